@@ -212,43 +212,6 @@ Public Class SpreadsheetImportViewModel
     End Function
 
     ''' <summary>
-    ''' The named arguments of a property's Import attribute, by name. Only the arguments written
-    ''' on a property count, so Unique is checked only where it is written.
-    ''' </summary>
-    Private Function ImportRules(Prop As PropertyInfo) As Dictionary(Of String, Object)
-        Dim Rules As New Dictionary(Of String, Object)
-        For Each a In Prop.CustomAttributes
-            If a.AttributeType Is GetType(Import) Then
-                For Each n In a.NamedArguments
-                    Rules(n.MemberName) = n.TypedValue.Value
-                Next
-            End If
-        Next
-        Return Rules
-    End Function
-
-    Private Function RuleValue(Rules As Dictionary(Of String, Object), Name As String, DefaultValue As Object) As Object
-        Dim Value As Object = Nothing
-        If Rules.TryGetValue(Name, Value) Then Return Value
-        Return DefaultValue
-    End Function
-
-    ''' <summary>
-    ''' True when no condition column is named, or when the row's cell in that column holds one of
-    ''' the pipe-separated values (or, with a leading !, none of them).
-    ''' </summary>
-    Private Function ConditionHolds(row As WorksheetRow, ConditionColumn As String, ConditionValues As String) As Boolean
-        If ConditionColumn = "" Then Return True
-        Dim ColMap As SpeadsheetColumnMap = Nothing
-        If Not ColProperties.TryGetValue(ConditionColumn, ColMap) Then Return False
-        Dim Text As String = If(IsCellEmpty(row, ColMap.ColNo), "", CStr(row.Cells(ColMap.ColNo).Value).Trim)
-        If ConditionValues.StartsWith("!") Then
-            Return Not ConditionValues.Substring(1).Split("|"c).Contains(Text)
-        End If
-        Return ConditionValues.Split("|"c).Contains(Text)
-    End Function
-
-    ''' <summary>
     ''' Reads one sheet row through the mapped columns into a new record of SpreadsheetDataType and
     ''' checks each cell against its property's Import rules, logging every failed rule against its
     ''' cell. A row that passes has the record's own ValidateAsync run on it. The record is added to
@@ -265,12 +228,12 @@ Public Class SpreadsheetImportViewModel
 
         For Each ColMap In ColProperties.Values
             Dim Prop As PropertyInfo = ColMap.ColPropertyInfo
-            Dim Rules As Dictionary(Of String, Object) = ImportRules(Prop)
+            Dim Rules As Dictionary(Of String, Object) = ImportRules(Prop, GetType(Import))
             ' A condition column (Status, Individual) decides whether the Mandatory and group rules
             ' apply to this row. A condition written without a group makes the column mandatory
             ' where it holds, as for an organisation's contact name.
             Dim ConditionColumn As String = CStr(RuleValue(Rules, "MandatoryConditionColumn", ""))
-            Dim Applies As Boolean = ConditionHolds(row, ConditionColumn, CStr(RuleValue(Rules, "MandatoryConditionValues", "")))
+            Dim Applies As Boolean = ConditionHolds(row, ColProperties, ConditionColumn, CStr(RuleValue(Rules, "MandatoryConditionValues", "")))
             Dim GroupNo As Integer = CInt(RuleValue(Rules, "MandatoryGroupNo", 0))
             Dim Mandatory As Boolean = CBool(RuleValue(Rules, "Mandatory", False)) OrElse (ConditionColumn <> "" AndAlso GroupNo = 0)
             Dim Empty As Boolean = IsCellEmpty(row, ColMap.ColNo)
@@ -442,7 +405,7 @@ Public Class SpreadsheetImportViewModel
         Try
             For Each Prop In SpreadsheetDataType.GetProperties
                 ' Only properties marked Import, and not as InternalColumn, are columns.
-                Dim Rules As Dictionary(Of String, Object) = ImportRules(Prop)
+                Dim Rules As Dictionary(Of String, Object) = ImportRules(Prop, GetType(Import))
                 If Not Prop.IsDefined(GetType(Import), True) OrElse CBool(RuleValue(Rules, "InternalColumn", False)) Then Continue For
 
                 Dim ColMap As New SpeadsheetColumnMap With {.ColNo = -1, .ColPropertyInfo = Prop, .DateFormat = SpeadsheetColumnMap.DateFormatEnum.None}

@@ -441,10 +441,10 @@ Partial Public Class SpreadsheetImportViewModel
 
         For Each ColMap In ColProperties.Values
             Dim Prop As PropertyInfo = ColMap.ColPropertyInfo
-            Dim Rules As Dictionary(Of String, Object) = ImportRules(Prop)
+            Dim Rules As Dictionary(Of String, Object) = ImportRules(Prop, GetType(Import))
             ' A condition column (Status, say) decides whether the Mandatory and group rules apply
             ' to this row; the values are pipe separated, and a leading ! means "any but these".
-            Dim Applies As Boolean = ConditionHolds(row, CStr(RuleValue(Rules, "MandatoryConditionColumn", "")), CStr(RuleValue(Rules, "MandatoryConditionValues", "")))
+            Dim Applies As Boolean = ConditionHolds(row, ColProperties, CStr(RuleValue(Rules, "MandatoryConditionColumn", "")), CStr(RuleValue(Rules, "MandatoryConditionValues", "")))
             Dim GroupNo As Integer = CInt(RuleValue(Rules, "MandatoryGroupNo", 0))
             Dim Empty As Boolean = IsCellEmpty(row, ColMap.ColNo)
 
@@ -568,39 +568,6 @@ Partial Public Class SpreadsheetImportViewModel
         ImportItem.Validated = RowOk
         DataModelList.Add(ImportItem)
         Return Not CheckFailed
-    End Function
-    ''' <summary>
-    ''' The named arguments of a property's Import attribute, by name.
-    ''' </summary>
-    Private Function ImportRules(ByVal Prop As PropertyInfo) As Dictionary(Of String, Object)
-        Dim Rules As New Dictionary(Of String, Object)
-        For Each a In Prop.CustomAttributes
-            If a.AttributeType.Name = "Import" Then
-                For Each n In a.NamedArguments
-                    Rules(n.MemberName) = n.TypedValue.Value
-                Next
-            End If
-        Next
-        Return Rules
-    End Function
-    Private Function RuleValue(ByVal Rules As Dictionary(Of String, Object), ByVal Name As String, ByVal DefaultValue As Object) As Object
-        Dim Value As Object = Nothing
-        If Rules.TryGetValue(Name, Value) Then Return Value
-        Return DefaultValue
-    End Function
-    ''' <summary>
-    ''' True when no condition column is named, or when the row's cell in that column holds one of
-    ''' the pipe-separated values (or, with a leading !, none of them).
-    ''' </summary>
-    Private Function ConditionHolds(ByVal row As WorksheetRow, ByVal ConditionColumn As String, ByVal ConditionValues As String) As Boolean
-        If ConditionColumn = "" Then Return True
-        Dim ColMap As SpeadsheetColumnMap = Nothing
-        If Not ColProperties.TryGetValue(ConditionColumn, ColMap) Then Return False
-        Dim Text As String = If(IsCellEmpty(row, ColMap.ColNo), "", CStr(row.Cells(ColMap.ColNo).Value).Trim)
-        If ConditionValues.StartsWith("!") Then
-            Return Not ConditionValues.Substring(1).Split("|"c).Contains(Text)
-        End If
-        Return ConditionValues.Split("|"c).Contains(Text)
     End Function
     Public Async Function ValidateExcel() As Task(Of Boolean) Implements ISpreadsheetImportViewModel.ValidateExcel
         ' Each run starts from a clean issue list and an empty model list, so results from a
