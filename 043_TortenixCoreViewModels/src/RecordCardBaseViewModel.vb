@@ -868,11 +868,23 @@ Partial Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBase
         Return ProcessCommandAsync(CStr(Param))
     End Function
     Public Overridable Overloads Async Function ProcessCommandAsync(Param As String) As Task(Of CommandReplyContext)
+        ' The toolbar's record commands reach the card's own save, add and delete, under whichever
+        ' of the twin names (Save/SaveDataAsync, Add/AddAsync, Delete/DeleteAsync) the card overrides.
+        Select Case Param
+            Case "SaveRecord"
+                Dim Reply As ServerReplyContext = Await OKToSaveAsync()
+                If Reply.Success Then Reply = Await SaveDataAsync()
+                Return Reply.ToCommandReplyContext(True)
+            Case "AddRecord"
+                Await AddAsync()
+                Return New CommandReplyContext(True)
+            Case "DeleteRecord"
+                Return (Await Delete(DisplayName)).ToCommandReplyContext(True)
+        End Select
         'Indicate the command has not been processed (i.e. Command not recognised)
         Await Task.FromResult(Of Boolean)(False)
 
-        ' Because the default reply is unsuccessful, any key that no override handles goes through
-        ' the error branch of MenuBarButtonCommandExecute.
+        ' Any other key is left unprocessed for the card's own override to handle.
         Return New CommandReplyContext(False)
     End Function
 #End Region
