@@ -49,11 +49,11 @@ Partial Public Class DatabaseManagerViewModel
                 For Each _FileInfo In _FileInfoArr
                     _Context = New ServerReplyContext
 
-                    ' The prefix "TortenixLocal" is 13 characters long, so the next six are
-                    ' read as the customer number. For example, TortenixLocal120001.sync gives
-                    ' 120001. A shorter or non-numeric name throws, and the scan stops for all
-                    ' remaining files.
-                    Dim _Customer As Integer = CInt(_FileInfo.Name.Substring(13, 6))
+                    ' The prefix "TortenixLocal_" (LocalDatabase's file name) is 14 characters
+                    ' long, so the next six are read as the customer number. For example,
+                    ' TortenixLocal_120001.sync gives 120001. A shorter or non-numeric name
+                    ' throws, and the scan stops for all remaining files.
+                    Dim _Customer As Integer = CInt(_FileInfo.Name.Substring(14, 6))
 
                     ' A file becomes a favourite only if its number matches a connection
                     ' already in DatabaseConnections. Other files are skipped.

@@ -29,10 +29,10 @@ Partial Public Class DatabaseManagerViewModel : Inherits BaseViewModel : Impleme
                 Dim mLocalSyncDI() As FileInfo = mApplicationDataFolderDI.GetFiles("*.sync", SearchOption.TopDirectoryOnly)
                 For mDatabaseIndex As Integer = 0 To mLocalSyncDI.Length - 1
                     Dim mLocalSyncFI As FileInfo = mLocalSyncDI(mDatabaseIndex)
-                    ' The customer number is the six characters starting at index 13 of the file
-                    ' name. A shorter name or non-digits there throws, and the outer Catch then
-                    ' reports it and stops scanning the remaining files.
-                    Dim mCustomerNo As Integer = CInt(mLocalSyncFI.Name.Substring(13, 6))
+                    ' The customer number is the six characters after "TortenixLocal_", from
+                    ' index 14 of the file name. A shorter name or non-digits there throws, and the
+                    ' outer Catch then reports it and stops scanning the remaining files.
+                    Dim mCustomerNo As Integer = CInt(mLocalSyncFI.Name.Substring(14, 6))
                     mServerReplyContext = Tortenix.DataProxy.LocalDatabase.GetBusinessNameFromLocalDatabase(mCustomerNo, mLocalSyncFileDirectory)
                     If Not (mServerReplyContext.Success) Then
                         DisplayErrorMessage($"Can't open Local Databases {mLocalSyncFI.Name}", mServerReplyContext.ErrorContext, Nothing)
