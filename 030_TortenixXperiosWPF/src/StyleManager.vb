@@ -10,9 +10,9 @@ Public Class StyleManager
         If Application.Current Is Nothing Then Exit Sub 'exit when there's no application (e.g. design mode)
 
         ' Theme file is Tortenix plus ThemeName, so "RoyalDark" loads TortenixRoyalDark.xaml.
-        Dim NewTheme = New ResourceDictionary() With {.Source = New Uri($"pack://application:,,,/Tortenix.Xperios.WPF;component/Themes/Tortenix{ThemeName}.xaml", UriKind.Absolute)}
+        Dim NewTheme = New ResourceDictionary() With {.Source = New Uri($"pack://application:,,,/Tortenix.Core.WPF;component/Themes/Tortenix{ThemeName}.xaml", UriKind.Absolute)}
 
-        Dim OldTheme = New ResourceDictionary() With {.Source = New Uri($"pack://application:,,,/Tortenix.Xperios.WPF;component/Themes/Tortenix.xaml", UriKind.Absolute)}
+        Dim OldTheme = New ResourceDictionary() With {.Source = New Uri($"pack://application:,,,/Tortenix.Core.WPF;component/Themes/Tortenix.xaml", UriKind.Absolute)}
 
 
         ' Loading both first means a missing theme file throws before existing resources are
