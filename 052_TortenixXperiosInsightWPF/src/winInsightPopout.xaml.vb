@@ -13,7 +13,13 @@ Public Class winInsightPopout
     Public Sub Display(ViewModel As InsightViewModel)
         ' Lets the view model close this window without holding a reference to it.
         ViewModel.CloseAction = New Action(Sub() Me.Close())
-        Stop
+        ' The view of InsightViewModel stands in 030 (InsightView), which finds its views by name.
+        WindowContent.Content = CType(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).GetView("InsightView", ViewModel)
+        Me.DataContext = ViewModel
+
+        ' Shown minimized; ContentRendered below then restores it to Normal once the content has drawn.
+        WindowState = WindowState.Minimized
+        Me.Show()
     End Sub
 
     ''' <summary>
