@@ -1,5 +1,4 @@
 Imports System.Collections.Generic
-Imports System.Runtime.Serialization
 
 ''' <summary>
 ''' ModelList is read-only to consumers and stays Nothing until it is assigned. The base is a data

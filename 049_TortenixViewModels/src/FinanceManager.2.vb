@@ -1,4 +1,3 @@
-Imports System.Collections.ObjectModel
 Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 Imports Zendevio.DataProxy
