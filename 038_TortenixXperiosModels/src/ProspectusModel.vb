@@ -55,8 +55,11 @@ Public Class ProspectusModel
     ''' sync registration. With UseMasterDatabase the name becomes "tblProspectusMaster".
     ''' </summary>
     Public Shared Function GetCreateSQLite(UseMasterDatabase As Boolean) As List(Of String)
-        Dim TableName As String = "tblProspectus"
-        If UseMasterDatabase Then TableName &= "Master"
+        ' The statements go to the proxy as text and a table name can't be a parameter, so the name
+        ' comes only from these constants.
+        Const LocalTableName As String = "tblProspectus"
+        Const MasterTableName As String = "tblProspectusMaster"
+        Dim TableName As String = If(UseMasterDatabase, MasterTableName, LocalTableName)
 
         Dim SQL As New List(Of String)
         Dim SB As New StringBuilder

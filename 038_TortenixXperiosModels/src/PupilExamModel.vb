@@ -53,8 +53,11 @@ Public Class PupilExamModel
     ''' "tblPupilExamMaster".
     ''' </summary>
     Public Shared Function GetCreateSQLite(UseMasterDatabase As Boolean) As List(Of String)
-        Dim TableName As String = "tblPupilExam"
-        If UseMasterDatabase Then TableName &= "Master"
+        ' The statements go to the proxy as text and a table name can't be a parameter, so the name
+        ' comes only from these constants.
+        Const LocalTableName As String = "tblPupilExam"
+        Const MasterTableName As String = "tblPupilExamMaster"
+        Dim TableName As String = If(UseMasterDatabase, MasterTableName, LocalTableName)
 
         Dim SQL As New List(Of String)
         Dim SB As New StringBuilder

@@ -251,17 +251,17 @@ Public Class ReportPupilProxy
 
         Dim tableName As String = "tblReportPupil"
         If Me.UseMasterDatabase Then tableName += "Master"
-        ' A quoted, comma-separated list for the IN clause; an empty list matches nothing.
-        Dim guidString = ""
+        ' One parameter per Guid for the IN clause (@ReportPupil0,@ReportPupil1 ...); an empty list matches nothing.
+        Dim parameters As New List(Of SqliteParameter)
         For Each itemGuid In syncReportPupilGuids
-            If guidString <> "" Then guidString += ","
-            guidString += "'" & itemGuid.ToString & "'"
+            parameters.Add(New SqliteParameter("@ReportPupil" & parameters.Count, itemGuid.ToString))
         Next
-        Dim sql = If(RecordInSync, "Delete from " & tableName, "Update " & tableName & " Set RecordDeleted = 1") & " where [ReportPupil] In (" & guidString & ")"
+        Dim sql = If(RecordInSync, "Delete from " & tableName, "Update " & tableName & " Set RecordDeleted = 1") & " where [ReportPupil] In (" & String.Join(",", parameters.Select(Function(p) p.ParameterName)) & ")"
         Using dbconn As New DatabaseConnection
             Using dbTransaction = dbconn.Connection.BeginTransaction(True)
                 Using cmd As New SqliteCommand(sql, dbconn.Connection, dbTransaction)
                     cmd.CommandType = Data.CommandType.Text
+                    cmd.Parameters.AddRange(parameters)
                     Try
                         Await cmd.ExecuteNonQueryAsync()
                     Catch ex As Exception

@@ -216,17 +216,17 @@ Public Class SLARequestChangeEventProxy
 
         Dim tableName As String = "tblSLARequestChangeEvent"
         If Me.UseMasterDatabase Then tableName += "Master"
-        ' A quoted, comma-separated list for the IN clause; an empty list matches nothing.
-        Dim guidString = ""
+        ' One parameter per Guid for the IN clause (@SLARequestEvent0,@SLARequestEvent1 ...); an empty list matches nothing.
+        Dim parameters As New List(Of SqliteParameter)
         For Each itemGuid In syncSLARequestChangeEventGuids
-            If guidString <> "" Then guidString += ","
-            guidString += "'" & itemGuid.ToString & "'"
+            parameters.Add(New SqliteParameter("@SLARequestEvent" & parameters.Count, itemGuid.ToString))
         Next
-        Dim sql = If(RecordInSync, "Delete from " & tableName, "Update " & tableName & " Set RecordDeleted = 1") & " where [SLARequestEvent] In (" & guidString & ")"
+        Dim sql = If(RecordInSync, "Delete from " & tableName, "Update " & tableName & " Set RecordDeleted = 1") & " where [SLARequestEvent] In (" & String.Join(",", parameters.Select(Function(p) p.ParameterName)) & ")"
         Using dbconn As New DatabaseConnection
             Using dbTransaction = dbconn.Connection.BeginTransaction(True)
                 Using cmd As New SqliteCommand(sql, dbconn.Connection, dbTransaction)
                     cmd.CommandType = Data.CommandType.Text
+                    cmd.Parameters.AddRange(parameters)
                     Try
                         Await cmd.ExecuteNonQueryAsync()
                     Catch ex As Exception

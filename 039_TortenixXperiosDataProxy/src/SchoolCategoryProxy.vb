@@ -284,19 +284,16 @@ Public Class SchoolCategoryProxy
         Dim SchoolCategoryTableName = "tblSchoolCategory"
         If Me.UseMasterDatabase Then SchoolCategoryTableName = SchoolCategoryTableName & "Master"
 
-        ' Builds a quoted, comma-separated list for the IN clause, e.g. two items give
-        ' '<guid1>','<guid2>'. Guid.ToString gives the same hyphenated text that the other methods
-        ' store in SchoolCategory. An empty list gives "In ()", which SQLite accepts and which matches
-        ' no rows.
-        Dim syncSchoolCategoryGuidArray = ""
+        ' One parameter per Guid for the IN clause, e.g. two items give @SchoolCategory0,@SchoolCategory1.
+        ' Guid.ToString gives the same hyphenated text that the other methods store in SchoolCategory.
+        ' An empty list gives "In ()", which SQLite accepts and which matches no rows.
+        Dim syncSchoolCategoryParameters As New List(Of SqliteParameter)
 
         'Get the Guids for the Sync.
         For Each syncGuid As Guid In syncSchoolCategoryGuids
-            If syncSchoolCategoryGuidArray <> "" Then
-                syncSchoolCategoryGuidArray = syncSchoolCategoryGuidArray & ","
-            End If
-            syncSchoolCategoryGuidArray = syncSchoolCategoryGuidArray & "'" & syncGuid.ToString & "'"
+            syncSchoolCategoryParameters.Add(New SqliteParameter("@SchoolCategory" & syncSchoolCategoryParameters.Count, syncGuid.ToString))
         Next
+        Dim syncSchoolCategoryGuidArray = String.Join(",", syncSchoolCategoryParameters.Select(Function(p) p.ParameterName))
 
 
         Using cn As New DatabaseConnection()
@@ -306,6 +303,7 @@ Public Class SchoolCategoryProxy
                     'Delete the record in sync
                     Using deleteCMD As New SqliteCommand("Delete from " & SchoolCategoryTableName & " where [SchoolCategory] In (" & syncSchoolCategoryGuidArray & ")", cn.Connection, tn)
                         deleteCMD.CommandType = CommandType.Text
+                        deleteCMD.Parameters.AddRange(syncSchoolCategoryParameters)
 
                         Try
                             Await deleteCMD.ExecuteNonQueryAsync()
@@ -319,6 +317,7 @@ Public Class SchoolCategoryProxy
                     'Set the recordDeleted to true
                     Using updateCMD As New SqliteCommand("Update " & SchoolCategoryTableName & " Set RecordDeleted = 1 where [SchoolCategory] In (" & syncSchoolCategoryGuidArray & ")", cn.Connection, tn)
                         updateCMD.CommandType = CommandType.Text
+                        updateCMD.Parameters.AddRange(syncSchoolCategoryParameters)
 
                         Try
                             Await updateCMD.ExecuteNonQueryAsync()

@@ -82,9 +82,9 @@ Public Class DisabilityProxy
 				LocalDatabase.ExecuteLocalSQL(oSQL.ToString)
 				'update table versioning - use the settings table
 				If oTableExist.ReplyObject = -1 Then
-					LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sTable & "'," & iCurrentVersionNo.ToString & ")")
+					LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values (@TableName,@VersionNo)", New SqliteParameter("@TableName", sTable), New SqliteParameter("@VersionNo", iCurrentVersionNo))
 				Else
-					LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & iCurrentVersionNo.ToString & " where TableName = '" & sTable & "'")
+					LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=@VersionNo where TableName = @TableName", New SqliteParameter("@TableName", sTable), New SqliteParameter("@VersionNo", iCurrentVersionNo))
 				End If
 				oReturn.ReplyObject = False
 			End If
@@ -363,18 +363,20 @@ Public Class DisabilityProxy
 			Dim sTable As String = "tblDisability"
 			If UseMasterDatabase = True Then sTable &= "Master"
 
-			Dim sDisabilityGuids As String = ""
+			' One parameter per Guid for the IN clause, e.g. @Disability0,@Disability1.
+			Dim oParameters As New List(Of SqliteParameter)
 			For Each oModel As System.Guid In syncDisabilityGuids
-				If sDisabilityGuids <> "" Then sDisabilityGuids &= ","
-				sDisabilityGuids &= "'" & oModel.ToString & "'"
+				oParameters.Add(New SqliteParameter("@Disability" & oParameters.Count, oModel.ToString))
 			Next
+			Dim sDisabilityParameters As String = String.Join(",", oParameters.Select(Function(oParameter) oParameter.ParameterName))
 
 			Dim oReturn As New ServerReplyContext
 
 			'Direct delete if recordInSync
 			If RecordInSync = True Then
-				Using oDelCmd = New SqliteCommand("Delete from " & sTable & " where [Disability] In (" & sDisabilityGuids & ")", LocalDatabase.LocalDatabaseConnection)
+				Using oDelCmd = New SqliteCommand("Delete from " & sTable & " where [Disability] In (" & sDisabilityParameters & ")", LocalDatabase.LocalDatabaseConnection)
 					oDelCmd.CommandType = CommandType.Text
+					oDelCmd.Parameters.AddRange(oParameters)
 					Try
 						Await oDelCmd.ExecuteNonQueryAsync
 					Catch ex As Exception
@@ -385,8 +387,9 @@ Public Class DisabilityProxy
 				End Using
 			Else
 				'do not delete the record, mark it as deleted
-				Using oDelCmd = New SqliteCommand("Update " & sTable & " Set RecordDeleted = 1 where [Disability] In (" & sDisabilityGuids & ")", LocalDatabase.LocalDatabaseConnection)
+				Using oDelCmd = New SqliteCommand("Update " & sTable & " Set RecordDeleted = 1 where [Disability] In (" & sDisabilityParameters & ")", LocalDatabase.LocalDatabaseConnection)
 					oDelCmd.CommandType = CommandType.Text
+					oDelCmd.Parameters.AddRange(oParameters)
 					Try
 						Await oDelCmd.ExecuteNonQueryAsync
 					Catch ex As Exception
@@ -455,8 +458,9 @@ Public Class DisabilityProxy
 			Dim sTable As String = "tblDisability"
 			If UseMasterDatabase = True Then sTable &= "Master"
 			Dim oReturn As New ServerLKModelReplyContext(Of LKDisabilityModel)
-			Using oLookupCmd As New SqliteCommand(String.Format(Me.LookupSQL(UseMasterDatabase) & " where Disability = '{0}' and " & sTable & ".RecordDeleted=0 ", ID.ToString), LocalDatabase.LocalDatabaseConnection)
+			Using oLookupCmd As New SqliteCommand(Me.LookupSQL(UseMasterDatabase) & " where Disability = @Disability and " & sTable & ".RecordDeleted=0 ", LocalDatabase.LocalDatabaseConnection)
 				oLookupCmd.CommandType = CommandType.Text
+				oLookupCmd.Parameters.AddWithValue("@Disability", ID.ToString)
 				Try
 					Using oSQLReader As SqliteDataReader = Await oLookupCmd.ExecuteReaderAsync
 						While oSQLReader.Read

@@ -68,10 +68,10 @@ Public Class ExamBoardGradeProxy
 			LocalDatabase.ExecuteLocalSQL(SB.ToString())
 			LocalDatabase.ExecuteLocalSQL("CREATE INDEX " & TableName & "_ExamBoard On " & TableName & " (ExamBoard)")
 			If CurrentLocalVersion = -1 Then
-				LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & SchemaVersion & ")")
+				LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values (@TableName,@VersionNo)", New SqliteParameter("@TableName", TableName), New SqliteParameter("@VersionNo", SchemaVersion))
 			Else
 				'Updating version no for this table
-				LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & SchemaVersion & " where TableName = '" & TableName & "'")
+				LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=@VersionNo where TableName = @TableName", New SqliteParameter("@TableName", TableName), New SqliteParameter("@VersionNo", SchemaVersion))
 			End If
 			LocalReply.ReplyObject = False
 		End If

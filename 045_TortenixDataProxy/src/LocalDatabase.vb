@@ -421,6 +421,27 @@ Public Class LocalDatabase
         Return sr
     End Function
 
+    ''' <summary>
+    ''' Executes a SQL Command against the Local Database with its values bound as parameters
+    ''' </summary>
+    Public Shared Function ExecuteLocalSQL(SQLCmd As String, ParamArray Parameters() As SqliteParameter) As ServerReplyContext
+        Dim sr = New ServerReplyContext
+        Try
+            Using cmd As SqliteCommand = New SqliteCommand(SQLCmd, LocalDatabaseConnection)
+                cmd.CommandType = CommandType.Text
+                For Each Parameter In Parameters
+                    cmd.Parameters.Add(Parameter)
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
+
+        Catch ex As Exception
+            sr.Success = False
+            sr.ErrorContext = New ErrorContext(ex, "ExecuteLocalSQL", "")
+        End Try
+        Return sr
+    End Function
+
     Public Shared Function TableExists(TableName As String) As ServerObjectReplyContext(Of Boolean)
         Dim sr As ServerObjectReplyContext(Of Boolean) = New ServerObjectReplyContext(Of Boolean) With {.ReplyObject = False}
         Using cmd As SqliteCommand = New SqliteCommand("SELECT name FROM sqlite_master WHERE type='table' AND NAME=@Name", LocalDatabaseConnection)

@@ -69,9 +69,9 @@ Public Class ProductLicenceProxy
                 LocalDatabase.ExecuteLocalSQL("CREATE INDEX " & strTableName & "_CustomerID On " & strTableName & " (CustomerID)")
 
                 If LocalObject.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & strTableName & "',1)")
+                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values (@TableName,@VersionNo)", New SqliteParameter("@TableName", strTableName), New SqliteParameter("@VersionNo", LocalVersion))
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & LocalVersion & " where TableName = '" & strTableName & "'")
+                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=@VersionNo where TableName = @TableName", New SqliteParameter("@TableName", strTableName), New SqliteParameter("@VersionNo", LocalVersion))
                 End If
                 cmd.ReplyObject = False
             End If
