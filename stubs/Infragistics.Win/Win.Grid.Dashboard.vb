@@ -195,9 +195,10 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property CalcManager As Object
         Public Property ImageList As ImageList
         Public Property DrawFilter As Object
-        ''' <summary>The cell being edited: the first cell of the active row, Nothing when no row is active.</summary>
+        ''' <summary>The active row's activated cell, else its first cell; Nothing when no row is active.</summary>
         Public ReadOnly Property ActiveCell As UltraGridCell
             Get
+                If ActivatedCell IsNot Nothing AndAlso ActivatedCell.Row Is ActiveRow Then Return ActivatedCell
                 If ActiveRow Is Nothing OrElse ActiveRow.Band Is Nothing OrElse ActiveRow.Band.Columns.Count = 0 Then Return Nothing
                 Return ActiveRow.Cells(0)
             End Get
@@ -280,9 +281,11 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Sub Refresh(action As RefreshRow, recursive As Boolean)
             Refresh(action)
         End Sub
-        ''' <summary>The row's first or last child row; the stand-in's rows have none, so Nothing.</summary>
+        ''' <summary>The row's first or last child row: a group-by row's first or last row; a data row of the stand-in has no child band, so Nothing.</summary>
         Public Function GetChild(which As ChildRow) As UltraGridRow
-            Return Nothing
+            Dim groupByRow = TryCast(Me, UltraGridGroupByRow)
+            If groupByRow Is Nothing OrElse groupByRow.Rows.Count = 0 Then Return Nothing
+            Return If(which = ChildRow.First, groupByRow.Rows(0), groupByRow.Rows(groupByRow.Rows.Count - 1))
         End Function
     End Class
 

@@ -517,6 +517,7 @@ Namespace Infragistics.Win.UltraWinGrid
         End Property
         Public Sub Activate()
             Row.Activate()
+            If Row.Grid IsNot Nothing Then Row.Grid.ActivatedCell = Me
         End Sub
     End Class
 
@@ -595,7 +596,7 @@ Namespace Infragistics.Win.UltraWinGrid
         End Property
         Public ReadOnly Property IsGroupByRow As Boolean
             Get
-                Return False
+                Return TypeOf Me Is UltraGridGroupByRow
             End Get
         End Property
         Public ReadOnly Property IsAddRow As Boolean
@@ -980,6 +981,9 @@ Namespace Infragistics.Win.UltraWinGrid
         Protected Overridable Sub OnActiveRowChanged()
         End Sub
 
+        ''' <summary>The cell last activated (UltraGridCell.Activate); the active cell while its row is the active row.</summary>
+        Friend Property ActivatedCell As UltraGridCell
+
         ''' <summary>Reads the rows anew from the data source and lays its properties out as band 0's columns.</summary>
         Public Sub DataBind()
             If m_BoundList IsNot Nothing Then RemoveHandler m_BoundList.ListChanged, AddressOf BoundListChanged
@@ -1110,12 +1114,64 @@ Namespace Infragistics.Win.UltraWinGrid
             If ActiveRow IsNot Nothing Then RaiseEvent AfterRowUpdate(Me, New RowEventArgs(ActiveRow))
         End Sub
 
+        Private m_Editor As TextBox
+        Private m_EditCell As UltraGridCell
+
+        ''' <summary>
+        ''' EnterEditMode opens a text box over the active cell's row holding the cell's text; Enter,
+        ''' leaving it or ExitEditMode writes the text to the cell, Escape closes it unchanged. Any
+        ''' other action is not performed (False).
+        ''' </summary>
         Public Function PerformAction(action As UltraGridAction) As Boolean
-            Return True
+            Select Case action
+                Case UltraGridAction.EnterEditMode
+                    If m_Editor IsNot Nothing Then Return True
+                    Dim cell = ActiveCell
+                    If cell Is Nothing Then Return False
+                    m_EditCell = cell
+                    Dim lineHeight = Font.Height + 2
+                    m_Editor = New TextBox With {.Text = cell.Text,
+                                                 .Bounds = New Rectangle(0, 2 + Rows.IndexOf(cell.Row) * lineHeight, Width, lineHeight)}
+                    AddHandler m_Editor.KeyDown, AddressOf EditorKeyDown
+                    AddHandler m_Editor.Leave, AddressOf EditorLeave
+                    Controls.Add(m_Editor)
+                    m_Editor.Focus()
+                    m_Editor.SelectAll()
+                    Return True
+                Case UltraGridAction.ExitEditMode
+                    Return EndEdit(True)
+            End Select
+            Return False
         End Function
         Public Function PerformAction(action As UltraGridAction, shift As Boolean, ctrl As Boolean) As Boolean
+            Return PerformAction(action)
+        End Function
+
+        Private Function EndEdit(commit As Boolean) As Boolean
+            If m_Editor Is Nothing Then Return False
+            Dim editor = m_Editor
+            Dim cell = m_EditCell
+            Dim newText = editor.Text
+            m_Editor = Nothing
+            m_EditCell = Nothing
+            RemoveHandler editor.Leave, AddressOf EditorLeave
+            Controls.Remove(editor)
+            editor.Dispose()
+            If commit AndAlso newText <> cell.Text Then cell.Value = newText
+            Invalidate()
             Return True
         End Function
+
+        Private Sub EditorKeyDown(sender As Object, e As KeyEventArgs)
+            If e.KeyCode = Keys.Enter OrElse e.KeyCode = Keys.Escape Then
+                e.SuppressKeyPress = True
+                EndEdit(e.KeyCode = Keys.Enter)
+            End If
+        End Sub
+
+        Private Sub EditorLeave(sender As Object, e As EventArgs)
+            EndEdit(True)
+        End Sub
     End Class
 
     Public Enum UltraGridAction
