@@ -1111,6 +1111,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         ''' <summary>Ends editing and commits the active row.</summary>
         Public Sub UpdateData()
+            EndEdit(True)
             If ActiveRow IsNot Nothing Then RaiseEvent AfterRowUpdate(Me, New RowEventArgs(ActiveRow))
         End Sub
 
