@@ -2,11 +2,14 @@
 ' TortenixBaseProxy and the 039/057 proxies), which can't be had. One generic handler serves every
 ' model of 038: one table per model, made from the model's own GetCreateSQLite (the configuration,
 ' which has none, from its properties), in a SQLite file of its own; the configuration summary is
-' read from that table. The APIKey header chooses the database: the master key gives Master.db, a
+' read from that table. The APIKey header chooses the database: a master key gives Master.db, a
 ' customer's APIKey0 (looked up in the master database's tblCustomer) gives Customer<CustomerNo>.db;
-' any other key is refused. A model on a contact (customer, user) comes with its contact row, and
+' any other key is refused, and only the connection check is answered without one (before a
+' database is picked). A model on a contact (customer, user) comes with its contact row, and
 ' {Model}DependantsMask brings its dependant lists (a user's rights). Replies are 014's envelopes,
-' written with Newtonsoft's default settings as BaseProxy reads them.
+' written with Newtonsoft's default settings as BaseProxy reads them. V5's proxies (045) and the
+' directory's (057 ZendevioADProxy) are served from the same files in their own form
+' (DataServer.V5.vb).
 Imports System.Globalization
 Imports System.IO
 Imports System.Net
@@ -17,12 +20,22 @@ Imports Microsoft.Data.Sqlite
 Imports Newtonsoft.Json
 Imports Tortenix.Xperios.Models
 
-Public Class DataServer
+Partial Public Class DataServer
     Implements IDisposable
 
     ' Dates are kept as text in one fixed form, so that comparing the text compares the dates.
     Private Const DateFormat As String = "yyyy-MM-dd HH:mm:ss.fff"
-    Private Shared ReadOnly ModelAssembly As Assembly = GetType(DatabaseCacheModel).Assembly
+    ' The models the tables are made from: 038's for the current program's proxies, 033's for V5's;
+    ' each request sets its own under Gate.
+    Private Class ModelSet
+        Public ModelAssembly As Assembly
+        Public ModelNamespace As String
+        Public ContactBaseModel As Type
+        ' Models that carry no GetCreateSQLite: every one a route names is made from its properties.
+        Public TablesFromProperties As Boolean
+    End Class
+    Private Shared ReadOnly XperiosModels As New ModelSet With {.ModelAssembly = GetType(DatabaseCacheModel).Assembly, .ModelNamespace = "Tortenix.Xperios.Models.", .ContactBaseModel = GetType(ContactBaseModel)}
+    Private ModelSource As ModelSet = XperiosModels
     ' Checked in this order: a list route before the single one, which would also match it.
     Private Shared ReadOnly Routes As Regex() = {
         New Regex("^Get(?<m>\w+?)ToSync$"),
@@ -34,7 +47,7 @@ Public Class DataServer
     Private ReadOnly Listener As New HttpListener
     Private ReadOnly BasePath As String
     Private ReadOnly DataFolder As String
-    Private ReadOnly MasterAPIKey As String
+    Private ReadOnly MasterAPIKeys As String()
     Private ReadOnly Gate As New Object
     Private ReadOnly Tables As New Dictionary(Of String, ModelTable)(StringComparer.OrdinalIgnoreCase)
 
@@ -54,7 +67,8 @@ Public Class DataServer
         Listener.Prefixes.Add(Prefix)
         BasePath = PrefixUri.AbsolutePath
         Me.DataFolder = DataFolder
-        Me.MasterAPIKey = MasterAPIKey
+        ' Several keys, separated by commas, may name the master database.
+        Me.MasterAPIKeys = MasterAPIKey.Split(","c)
         Directory.CreateDirectory(DataFolder)
     End Sub
 
@@ -107,8 +121,12 @@ Public Class DataServer
             End Using
         End If
 
+        Dim Key = Request.Headers("APIKey")
         SyncLock Gate
-            Dim DatabaseFile = ResolveDatabase(Request.Headers("APIKey"))
+            ModelSource = If(IsV5Request(Request, Action, Key), V5Models, XperiosModels)
+            ' A connection check made before a database is picked names none.
+            If String.IsNullOrEmpty(Key) AndAlso String.Equals(UrlPath.Trim("/"c), "ConnectionManager/CheckConnection", StringComparison.OrdinalIgnoreCase) Then Return New ServerReplyContext
+            Dim DatabaseFile = ResolveDatabase(Key)
             If DatabaseFile Is Nothing Then
                 Status = 401
                 Return New With {Key .Message = "The APIKey names no database"}
@@ -129,6 +147,8 @@ Public Class DataServer
                         Return GetFullTableList(Db, DatabaseFile)
                     Case "configuration/selectsummary"
                         Return New ServerModelListReplyContext(Of IBaseModel) With {.ModelList = SelectSummary(Db)}
+                    Case "zendevioad/getuserbyid", "zendevioad/createuser"
+                        Return ServeDirectory(Db, Action, Query, Body)
                 End Select
 
                 For RouteNo = 0 To Routes.Length - 1
@@ -160,7 +180,7 @@ Public Class DataServer
     Private Function ResolveDatabase(Key As String) As String
         If String.IsNullOrEmpty(Key) Then Return Nothing
         Dim MasterFile = Path.Combine(DataFolder, "Master.db")
-        If Key = MasterAPIKey Then Return MasterFile
+        If MasterAPIKeys.Contains(Key) Then Return MasterFile
         Using Db As New SqliteConnection("Data Source=" & MasterFile)
             Db.Open()
             Using Cmd As New SqliteCommand("Select count(*) from sqlite_master where type = 'table' and name = 'tblCustomer'", Db)
@@ -177,34 +197,34 @@ Public Class DataServer
 
     ''' <summary>
     ''' The model type by name (as "AcademicYearTerm" gives AcademicYearTermModel), with its table
-    ''' as the model's GetCreateSQLite names it; Nothing when 038 holds no such model.
+    ''' as the model's GetCreateSQLite names it; Nothing when the request's models hold no such model.
     ''' </summary>
     Private Function GetModelTable(Name As String) As ModelTable
         Dim Table As ModelTable = Nothing
-        If Tables.TryGetValue(Name, Table) Then Return Table
-        Dim ModelType = ModelAssembly.GetType("Tortenix.Xperios.Models." & Name & "Model", False, True)
+        If Tables.TryGetValue(ModelSource.ModelNamespace & Name, Table) Then Return Table
+        Dim ModelType = ModelSource.ModelAssembly.GetType(ModelSource.ModelNamespace & Name & "Model", False, True)
         Dim Create = ModelType?.GetMethod("GetCreateSQLite", BindingFlags.Public Or BindingFlags.Static, Nothing, {GetType(Boolean)}, Nothing)
         If ModelType Is Nothing OrElse Not GetType(IBaseModel).IsAssignableFrom(ModelType) Then Return Nothing
-        If Create Is Nothing AndAlso Not GetType(RecordCardBaseModel).IsAssignableFrom(ModelType) Then Return Nothing
+        If Create Is Nothing AndAlso Not GetType(RecordCardBaseModel).IsAssignableFrom(ModelType) AndAlso Not ModelSource.TablesFromProperties Then Return Nothing
         Table = New ModelTable With {.ModelType = ModelType, .CreateSQL = If(Create Is Nothing, GetCreateFromProperties(ModelType), CType(Create.Invoke(Nothing, {False}), List(Of String)))}
         Table.TableName = Regex.Match(Table.CreateSQL(0), "CREATE\s+TABLE\s+\[?(\w+)", RegexOptions.IgnoreCase).Groups(1).Value
         For Each Prop In ModelType.GetProperties(BindingFlags.Public Or BindingFlags.Instance)
             If Prop.CanRead AndAlso Prop.CanWrite AndAlso Prop.GetIndexParameters().Length = 0 AndAlso Not Table.Properties.ContainsKey(Prop.Name) Then Table.Properties.Add(Prop.Name, Prop)
         Next
-        Tables.Add(Name, Table)
+        Tables.Add(ModelSource.ModelNamespace & Name, Table)
         Return Table
     End Function
 
     ''' <summary>
     ''' The table of a record model that has no GetCreateSQLite (the configuration: one record on the
-    ''' server, which no local cache holds, so it goes into no tblSyncTables): a column for each of
-    ''' the model's own properties, keyed on the one named as the model, and the columns that every
-    ''' GetCreateSQLite ends with.
+    ''' server, which no local cache holds, so it goes into no tblSyncTables; and V5's models): a
+    ''' column for each of the model's own values, keyed on the one named as the model, and the
+    ''' columns that every GetCreateSQLite ends with.
     ''' </summary>
     Private Shared Function GetCreateFromProperties(ModelType As Type) As List(Of String)
         Dim Name = ModelType.Name.Substring(0, ModelType.Name.Length - "Model".Length)
         Dim Columns = ModelType.GetProperties(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly).
-            Where(Function(p) p.CanWrite AndAlso p.GetIndexParameters().Length = 0).
+            Where(Function(p) p.CanWrite AndAlso p.GetIndexParameters().Length = 0 AndAlso IsColumnType(p.PropertyType)).
             Select(Function(p) $"[{p.Name}]" & If(p.Name = Name, " Primary Key", ""))
         Return New List(Of String) From {$"CREATE TABLE tbl{Name}({String.Join(", ", Columns)}, [Archive], [RecordDeleted] NOT NULL, [ModifiedDateTime], [LastSyncDateTime])"}
     End Function
@@ -219,6 +239,7 @@ Public Class DataServer
                     Next
                     Tx.Commit()
                 End Using
+                RegisterV5Table(Db, Table)
             End If
         End Using
         If Table.Columns IsNot Nothing Then Return
@@ -294,7 +315,7 @@ Public Class DataServer
     ''' contact's ContactID, as vw_Customer and the user lookup join them); else Nothing.
     ''' </summary>
     Private Function GetContactTable(Db As SqliteConnection, Table As ModelTable) As ModelTable
-        If Not GetType(ContactBaseModel).IsAssignableFrom(Table.ModelType) Then Return Nothing
+        If Not ModelSource.ContactBaseModel.IsAssignableFrom(Table.ModelType) Then Return Nothing
         Dim Contact = GetModelTable("Contact")
         EnsureTable(Db, Contact)
         Return Contact
@@ -312,13 +333,13 @@ Public Class DataServer
         If Contact IsNot Nothing AndAlso Not String.Equals(Query("IncludeContact"), "False", StringComparison.OrdinalIgnoreCase) Then
             For Each Model In Models
                 Dim Found = ReadModels(Db, Contact, New Specialized.NameValueCollection From {{"ContactID", KeyOf(Model)}}, "").FirstOrDefault()
-                If Found IsNot Nothing Then CType(Model, ContactBaseModel).ContactModel = CType(Found, ContactModel)
+                If Found IsNot Nothing Then Table.Properties("ContactModel").SetValue(Model, Found)
             Next
         End If
         For Each Name In Query.AllKeys
             If Name Is Nothing OrElse Not Name.EndsWith("DependantsMask", StringComparison.OrdinalIgnoreCase) Then Continue For
             Dim Mask = Long.Parse(Query(Name).Trim())
-            Dim DependantEnum = ModelAssembly.GetType("Tortenix.Xperios.Models." & Name.Substring(0, Name.Length - "sMask".Length) & "Enum", False, True)
+            Dim DependantEnum = ModelSource.ModelAssembly.GetType(ModelSource.ModelNamespace & Name.Substring(0, Name.Length - "sMask".Length) & "Enum", False, True)
             If DependantEnum Is Nothing Then Continue For
             For Each Field In DependantEnum.GetFields(BindingFlags.Public Or BindingFlags.Static)
                 Dim Bit = Convert.ToInt64(Field.GetValue(Nothing))
@@ -508,6 +529,14 @@ Public Class DataServer
 
     Private Shared Function ModelName(TableName As String) As String
         Return If(TableName.StartsWith("tbl"), TableName.Substring(3), TableName)
+    End Function
+
+    ''' <summary>
+    ''' A value a column holds; a model's lists (its dependants) and contact stand in tables of their own.
+    ''' </summary>
+    Private Shared Function IsColumnType(Type As Type) As Boolean
+        Dim T = If(Nullable.GetUnderlyingType(Type), Type)
+        Return T.IsPrimitive OrElse T.IsEnum OrElse {GetType(String), GetType(Guid), GetType(Date), GetType(Decimal), GetType(Byte())}.Contains(T)
     End Function
 
     Private Shared Function ColumnType(Table As ModelTable, Column As String) As Type

@@ -1,6 +1,6 @@
 ' Stands in for the program's REST data server (the API service behind 024 BaseProxy, 054
 ' TortenixBaseProxy and the 039/057 proxies), which can't be had. Start:
-'   mono DataServer.exe --urls http://127.0.0.1:5000/api/ [--data <folder>] [--master-key <key>]
+'   mono DataServer.exe --urls http://127.0.0.1:5000/api/ [--data <folder>] [--master-key <key>[,<key>...]]
 ' Options left out come from DataServer.exe.config (appSettings Urls, DataFolder, MasterAPIKey).
 Imports System.Configuration
 

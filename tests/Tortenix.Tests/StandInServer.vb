@@ -9,6 +9,8 @@ Public NotInheritable Class StandInServer
     Implements IDisposable
 
     Public Const MasterKey As String = "YOUR-MASTER-API-KEY"
+    ''' <summary>The base address the server listens on.</summary>
+    Public ReadOnly Address As String
     Private ReadOnly Server As DataServer.DataServer
     Private ReadOnly Client As HttpClient
 
@@ -17,9 +19,11 @@ Public NotInheritable Class StandInServer
         Probe.Start()
         Dim Port = CType(Probe.LocalEndpoint, IPEndPoint).Port
         Probe.Stop()
-        Server = New DataServer.DataServer($"http://127.0.0.1:{Port}/api/", Folder, MasterKey)
+        Address = $"http://127.0.0.1:{Port}/api/"
+        ' V5's master key (045) and the Zendevio proxies' key (057) name the master database too.
+        Server = New DataServer.DataServer(Address, Folder, MasterKey & ",YOUR_MASTER_API_KEY,<API_KEY>")
         Server.Start()
-        Client = New HttpClient With {.BaseAddress = New Uri($"http://127.0.0.1:{Port}/api/")}
+        Client = New HttpClient With {.BaseAddress = New Uri(Address)}
         Tortenix.Xperios.Shared.DataProxy.TortenixBaseProxy.SetWebAccessDefaults(Function() Task.FromResult(Client))
         Tortenix.Xperios.DataProxy.TortenixBaseProxy.SetWebAccessDefaults(Function() Task.FromResult(Client))
         Tortenix.Core.BaseProxy.WorkOffline = False
