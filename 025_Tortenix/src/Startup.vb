@@ -48,6 +48,8 @@ Module Startup
         Bootstrapper.Bind(Of ISpreadsheetViewModel, SpreadsheetViewModel)()
         Bootstrapper.Bind(Of ISpreadsheetImportViewModel, SpreadsheetImportViewModel)()
 
+        LoadSettings(ZendevioHttpClient)
+
         'SHOW THE SPLASH SCREEN
         Dim win As New winSplash()
         win.ShowDialog()
@@ -76,6 +78,19 @@ Module Startup
             ' Shutdown runs whether Run returns normally or throws.
             appBootstrapper.Shutdown()
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' V5's settings file beside the executable (Tortenix.Ensemble.Json, which also names the data
+    ''' folder); its DataServerAddress, as Xperios' does, points the proxies at that server.
+    ''' </summary>
+    Private Sub LoadSettings(ZendevioHttpClient As Net.Http.HttpClient)
+        Bootstrapper.PlatformHelper.LoadConfig("Ensemble")
+        Dim DataServerAddress As String = Bootstrapper.PlatformHelper.TortenixConfigViewModel?.DataServerAddress
+        If Not String.IsNullOrEmpty(DataServerAddress) Then
+            DataProxy.TortenixBaseProxy.DataServerAddress = DataServerAddress
+            ZendevioHttpClient.BaseAddress = New Uri(DataServerAddress)
+        End If
     End Sub
 
     Private Sub AddressChangedCallback(sender As Object, e As EventArgs)

@@ -22,6 +22,12 @@ Public Class TortenixBaseProxy
     'and provide some much needed data services
     Protected APIKey As String = ""
 
+    ''' <summary>
+    ''' The data server's base address from V5's settings (DataServerAddress); empty keeps the hosts
+    ''' the instances name.
+    ''' </summary>
+    Public Shared Property DataServerAddress As String = ""
+
     Public Shared Sub SetWebAccessDefaults(Optional ConnectionAlwaysAvailable As Boolean = False)
         ' The minor assembly version selects the service host; for example, version 4.7 gives
         ' apiservicev7.
@@ -46,6 +52,7 @@ Public Class TortenixBaseProxy
         If URL = "" Then
             URL = "ConnectionManager/CheckConnection"
         End If
+        If DataServerAddress <> "" Then Return DataServerAddress & URL
 
         ' Any instance value other than Dev or Staging resolves to the live host.
         If ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.DevInstance Then
@@ -57,6 +64,7 @@ Public Class TortenixBaseProxy
         End If
     End Function
     Protected Friend Function APIConnector(URL As String) As String
+        If DataServerAddress <> "" Then Return DataServerAddress & URL
         ' Staging and live point at the same connector host; only Dev differs.
         If ProxyHelper.APIConnectorInstance = DataMgrInstanceEnum.DevInstance Then
             Return $"https://localhost:44348/api/{URL}"
