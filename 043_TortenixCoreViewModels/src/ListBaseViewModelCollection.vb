@@ -294,8 +294,9 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
                             Async Function()
                                 Try
                                     ' The Using block disposes the scope whether the task
-                                    ' completes, is cancelled or throws.
-                                    Using ToolbarCoordinator.BeginScope()
+                                    ' completes, is cancelled or throws. A list in no display
+                                    ' panel has no toolbar, so no scope.
+                                    Using Me.ToolbarCoordinator?.BeginScope()
                                         ' Read when the task starts. When it is False, the
                                         ' selection still applies on the thread pool, just
                                         ' without the wait.
@@ -1187,12 +1188,12 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
 
     ''' <summary>
     ''' By default this reports True after refreshing the toolbar inline, when that option is
-    ''' on.
+    ''' on and the list has a toolbar (it stands in a display panel).
     ''' </summary>
     Public Overridable Async Function CurrentListViewModelChangedAsync(value As T) As Task(Of Boolean)
         CurrentListViewModelChanged(value)
         If RefreshToolBarOnSelectionChanged Then
-            ToolbarCoordinator.RefreshToolbarInline()
+            ToolbarCoordinator?.RefreshToolbarInline()
         End If
         Return Await Task.FromResult(True)
     End Function

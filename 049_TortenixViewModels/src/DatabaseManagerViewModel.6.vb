@@ -34,7 +34,8 @@ Partial Public Class DatabaseManagerViewModel
         End If
 
         Dim Contacts As New ZendevioContactViewModelCollection
-        Contacts.CurrentListViewModel = New ZendevioContactViewModel(Contacts, True, UserReply.Model)
+        ' Made current at once (the setter waits for a pause in the user's selection).
+        Await Contacts.SetCurrentListItemAsync(New ZendevioContactViewModel(Contacts, True, UserReply.Model))
         EnsembleViewModel.ZendevioContactViewModelCollection = Contacts
         EnsembleViewModel.ConsoleViewModel.LoggedIn = True
         ZendevioContactChanged()
@@ -158,7 +159,7 @@ Partial Public Class DatabaseManagerViewModel
     ''' One sync pass: the server lists the tables changed and the rows deleted since the last
     ''' sync; each changed table is fetched (from the beginning when its local table was just
     ''' made, or when a resync is asked for) and the deleted rows removed. The first pass of a
-    ''' new database raises InitialCoreTableSyncComplete.
+    ''' new database reads the user's rights and raises InitialCoreTableSyncComplete.
     ''' </summary>
     Private Async Function PerformSyncAsync() As Task(Of ServerReplyContext)
         Do While TasksAreRunning
@@ -195,6 +196,9 @@ Partial Public Class DatabaseManagerViewModel
             LastSyncDateTime = Cache.LastSyncDateTime
             EnsembleViewModel.ConsoleViewModel.CurrentProcess = "All data is up to date"
             If LocalDatabase.IsNewDatabase Then
+                ' The user's group rights stand locally once this first pass has brought them.
+                Dim RightsReply As ServerReplyContext = Await SetUserRights()
+                If Not RightsReply.Success Then Return RightsReply
                 LocalDatabase.IsNewDatabase = False
                 RaiseEvent InitialCoreTableSyncComplete(Me, EventArgs.Empty)
             End If
