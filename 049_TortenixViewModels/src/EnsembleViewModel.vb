@@ -246,9 +246,10 @@ Public Class EnsembleViewModel
             'End of Resolving the Culture
 #End If
 
-            ' Fallback is returned only when this throws, for example when no resources can be
-            ' found. A key absent from the resources yields Nothing.
+            ' Fallback is returned when this throws, for example when no resources can be found,
+            ' and, through the core strings, for a key absent from the resources.
             returnResource = ViewModelResourceManager.GetString(Key)
+            If returnResource Is Nothing Then returnResource = TortenixLanguage.GetLanguageString(Key, Fallback)
 
         Catch ex As Exception
             'resx is not accessible or not dound
