@@ -2,6 +2,7 @@ Imports Xunit
 Imports System.IO
 Imports System.ServiceModel
 Imports System.ServiceModel.Channels
+Imports System.ServiceModel.Description
 Imports System.Threading
 Imports System.Windows.Forms
 Imports Tortenix.Connector
@@ -15,6 +16,7 @@ Imports Tortenix.DataObject.Models
 ''' WCF clients from data services on this machine (the address the "local" start parameter
 ''' selects) and shows it.
 ''' </summary>
+<Collection("V4 data services")>
 Public Class DashboardFormTests
 
     ''' <summary>
@@ -77,46 +79,16 @@ Public Class DashboardFormTests
 
     <Fact>
     Public Sub JobRoleCard_ShowsTheRecordReadFromTheDataServices()
-        Const CustomerNo As Integer = 90417
-        Dim CacheFolder As String = Path.Combine(TortenixUserSettings.GetUserSettingsDirectory, "LocalCache", "Cloud_" & CustomerNo)
-        Dim WasLocal As Boolean = ConnectorSharedData.UseLocalWebServer
-        Dim WasConnection As Connection = ConnectorSharedData.curConnection
-        Dim WasProduct As IProduct = Common.Product
-        Dim WasUser As tblUser = Common.CurrenttblUser
-        Dim WasContext As SynchronizationContext = SynchronizationContext.Current
-        Dim WasAutoInstall As Boolean = WindowsFormsSynchronizationContext.AutoInstall
-        If Directory.Exists(CacheFolder) Then Directory.Delete(CacheFolder, True)
-
-        ' As DashboardMgr does for the "local" start parameter, and the console once the database
-        ' is open: a cloud connection, a user, and the function in the loaded list.
-        ConnectorSharedData.UseLocalWebServer = True
-        ConnectorSharedData.curConnection = New Connection With {.ConnectionType = Connection.ConnectionTypeEnum.Cloud, .TortenixCustomerNo = CustomerNo}
-        Common.Product = Nothing
-        Common.CurrenttblUser = New tblUser With {.UserID = Guid.Empty}
-        If Not Common.LoadedFunctionList.ContainsKey("JobRole") Then
-            Common.LoadedFunctionList.Add("JobRole", New FunctionInfo("Job Roles", 7, "RW", "JobRole", FunctionInfo.FunctionTypes.Form, True, False))
-        End If
-        ' Mono's WCF client waits on the calling thread's synchronization context; on a thread
-        ' holding Windows Forms' own it hangs now and then, so the card runs without one.
-        WindowsFormsSynchronizationContext.AutoInstall = False
-        SynchronizationContext.SetSynchronizationContext(Nothing)
-
         Dim Services As New DataServices
         Dim Record As New tblJobRole With {.JobRoleDsc = "Peripatetic Teacher"}
         Services.JobRoles.Add(Record.JobRole, Record)
 
-        Dim Binding As New CustomBinding
-        DashboardCloudService.InitialiseBinding(Binding)
-        Dim Hosts As New List(Of ServiceHost)
-        Try
+        Using Session As New V4FormSession(90417, "JobRole", "Job Roles")
             For Each Endpoint In {(GetType(Tortenix.IDataAccess.IJobRole), "JobRole", "Education"),
                                   (GetType(Tortenix.IDataAccess.IUserField), "UserField", "Dashboard"),
                                   (GetType(Tortenix.IDataAccess.IUserData), "UserData", "Dashboard"),
                                   (GetType(Tortenix.IDataAccess.ICacheManager), "CacheManager", "Dashboard")}
-                Dim Host As New ServiceHost(Services)
-                Host.AddServiceEndpoint(Endpoint.Item1, Binding, DashboardCloudService.getEndpointAddress(Endpoint.Item2, Endpoint.Item3))
-                Host.Open()
-                Hosts.Add(Host)
+                Session.Host(Services, Endpoint.Item1, Endpoint.Item2, Endpoint.Item3)
             Next
 
             Dim Card As New Tortenix.Dashboard.frmJobRole
@@ -133,18 +105,80 @@ Public Class DashboardFormTests
                 Card.Close()
                 Card.Dispose()
             End Try
-        Finally
-            For Each Host In Hosts
-                Host.Close()
-            Next
-            SynchronizationContext.SetSynchronizationContext(WasContext)
-            WindowsFormsSynchronizationContext.AutoInstall = WasAutoInstall
-            Common.CurrenttblUser = WasUser
-            Common.Product = WasProduct
-            ConnectorSharedData.curConnection = WasConnection
-            ConnectorSharedData.UseLocalWebServer = WasLocal
-            If Directory.Exists(CacheFolder) Then Directory.Delete(CacheFolder, True)
-        End Try
+        End Using
+    End Sub
+
+End Class
+
+''' <summary>
+''' What DashboardMgr and the console have set up when a record form opens: the "local" start
+''' parameter's cloud connection, the customer's connection key, the configuration, a user and the
+''' form's function in the loaded list; and the V4 data services the form calls, hosted on this
+''' machine at the addresses that connection selects (one port, so the tests that host them run in
+''' one collection). Dispose closes the services and puts the state back.
+''' </summary>
+Public NotInheritable Class V4FormSession
+    Implements IDisposable
+
+    Private ReadOnly Hosts As New List(Of ServiceHost)
+    Private ReadOnly CacheFolder As String
+    Private ReadOnly WasLocal As Boolean = ConnectorSharedData.UseLocalWebServer
+    Private ReadOnly WasConnection As Connection = ConnectorSharedData.curConnection
+    Private ReadOnly WasKey As ConnectionContext = Common.ConnectionKey
+    Private ReadOnly WasConfiguration As dtoConfiguration = Common.curConfiguration
+    Private ReadOnly WasPlugin As IPluginDefinitionInterface = Common.PluginDefinition
+    Private ReadOnly WasProduct As IProduct = Common.Product
+    Private ReadOnly WasUser As tblUser = Common.CurrenttblUser
+    Private ReadOnly WasContext As SynchronizationContext = SynchronizationContext.Current
+    Private ReadOnly WasAutoInstall As Boolean = WindowsFormsSynchronizationContext.AutoInstall
+
+    Public Sub New(CustomerNo As Integer, FunctionKey As String, FunctionName As String)
+        CacheFolder = Path.Combine(TortenixUserSettings.GetUserSettingsDirectory, "LocalCache", "Cloud_" & CustomerNo)
+        If Directory.Exists(CacheFolder) Then Directory.Delete(CacheFolder, True)
+
+        ConnectorSharedData.UseLocalWebServer = True
+        ConnectorSharedData.curConnection = New Connection With {.ConnectionType = Connection.ConnectionTypeEnum.Cloud, .TortenixCustomerNo = CustomerNo}
+        Common.ConnectionKey = New ConnectionContext(Guid.NewGuid)
+        Common.curConfiguration = New dtoConfiguration
+        Common.Product = Nothing
+        Common.CurrenttblUser = New tblUser With {.UserID = Guid.Empty}
+        If Not Common.LoadedFunctionList.ContainsKey(FunctionKey) Then
+            Common.LoadedFunctionList.Add(FunctionKey, New FunctionInfo(FunctionName, 7, "RW", FunctionKey, FunctionInfo.FunctionTypes.Form, True, False))
+        End If
+        ' Mono's WCF client waits on the calling thread's synchronization context; on a thread
+        ' holding Windows Forms' own it hangs now and then, so the forms run without one.
+        WindowsFormsSynchronizationContext.AutoInstall = False
+        SynchronizationContext.SetSynchronizationContext(Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' Hosts Services as the data service ClassName of Subpath; a behaviour may answer the calls
+    ''' of a contract that Services does not implement.
+    ''' </summary>
+    Public Sub Host(Services As Object, Contract As Type, ClassName As String, Subpath As String, Optional Behaviour As IEndpointBehavior = Nothing)
+        Dim Binding As New CustomBinding
+        DashboardCloudService.InitialiseBinding(Binding)
+        Dim Service As New ServiceHost(Services)
+        Dim Endpoint As ServiceEndpoint = Service.AddServiceEndpoint(Contract, Binding, DashboardCloudService.getEndpointAddress(ClassName, Subpath))
+        If Behaviour IsNot Nothing Then Endpoint.Behaviors.Add(Behaviour)
+        Service.Open()
+        Hosts.Add(Service)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each Service In Hosts
+            Service.Close()
+        Next
+        SynchronizationContext.SetSynchronizationContext(WasContext)
+        WindowsFormsSynchronizationContext.AutoInstall = WasAutoInstall
+        Common.CurrenttblUser = WasUser
+        Common.Product = WasProduct
+        Common.PluginDefinition = WasPlugin
+        Common.curConfiguration = WasConfiguration
+        Common.ConnectionKey = WasKey
+        ConnectorSharedData.curConnection = WasConnection
+        ConnectorSharedData.UseLocalWebServer = WasLocal
+        If Directory.Exists(CacheFolder) Then Directory.Delete(CacheFolder, True)
     End Sub
 
 End Class

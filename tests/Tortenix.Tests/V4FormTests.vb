@@ -1,0 +1,240 @@
+Imports Xunit
+Imports System.ComponentModel
+Imports System.Reflection
+Imports System.Runtime.Remoting.Messaging
+Imports System.Runtime.Remoting.Proxies
+Imports System.ServiceModel
+Imports System.ServiceModel.Channels
+Imports System.ServiceModel.Description
+Imports System.ServiceModel.Dispatcher
+Imports Tortenix.CoreV4
+Imports Tortenix.DataObject
+Imports Tortenix.DataObject.Models
+Imports Tortenix.Manager.DataObject
+
+''' <summary>
+''' V4 record forms (006) under Windows Forms, each made as PluginDefinition.DisplayForms makes it
+''' (New, then Display with the console's display type, the record and the console's list), against
+''' the V4 data services hosted on this machine (V4FormSession).
+''' </summary>
+<Collection("V4 data services")>
+Public Class V4FormTests
+
+    ''' <summary>
+    ''' Stands in for the V4 data services a form calls: each operation answered in Answers by its
+    ''' name; any other has nothing on record, so its reply is an empty one of the type it returns
+    ''' (an empty lookup list, a parameter row of defaults, no validation message).
+    ''' </summary>
+    <ServiceBehavior(InstanceContextMode:=InstanceContextMode.Single, UseSynchronizationContext:=False)>
+    Public Class DataServices
+        Implements IEndpointBehavior
+
+        Public ReadOnly Answers As New Dictionary(Of String, Func(Of Object(), Object))
+
+        Public Function Answer(Operation As MethodInfo, Args As Object()) As Object
+            Dim Reply As Func(Of Object(), Object) = Nothing
+            If Answers.TryGetValue(Operation.Name, Reply) Then Return Reply(Args)
+            If Operation.ReturnType Is GetType(Void) OrElse Operation.ReturnType Is GetType(String) Then Return Nothing
+            Return Activator.CreateInstance(Operation.ReturnType)
+        End Function
+
+        ''' <summary>Hosts these services as the V4 data service of each class name and path.</summary>
+        Public Sub HostIn(Session As V4FormSession, ParamArray Services As (ClassName As String, Subpath As String)())
+            For Each Service In Services
+                Dim Contract As Type = GetType(Tortenix.IDataAccess.IJobRole).Assembly.GetType("Tortenix.IDataAccess.I" & Service.ClassName, True, True)
+                Session.Host(Me, Contract, Service.ClassName, Service.Subpath, Me)
+            Next
+        End Sub
+
+        Private Sub ApplyDispatchBehavior(Endpoint As ServiceEndpoint, Dispatcher As EndpointDispatcher) Implements IEndpointBehavior.ApplyDispatchBehavior
+            For Each Operation In Dispatcher.DispatchRuntime.Operations
+                Operation.Invoker = New Answering(Me, Endpoint.Contract.ContractType.GetMethod(Operation.Name))
+            Next
+        End Sub
+
+        Private Sub AddBindingParameters(Endpoint As ServiceEndpoint, Parameters As BindingParameterCollection) Implements IEndpointBehavior.AddBindingParameters
+        End Sub
+
+        Private Sub ApplyClientBehavior(Endpoint As ServiceEndpoint, Client As ClientRuntime) Implements IEndpointBehavior.ApplyClientBehavior
+        End Sub
+
+        Private Sub Validate(Endpoint As ServiceEndpoint) Implements IEndpointBehavior.Validate
+        End Sub
+
+        Private Class Answering
+            Implements IOperationInvoker
+
+            Private ReadOnly Services As DataServices
+            Private ReadOnly Operation As MethodInfo
+
+            Public Sub New(Services As DataServices, Operation As MethodInfo)
+                Me.Services = Services
+                Me.Operation = Operation
+            End Sub
+
+            Public ReadOnly Property IsSynchronous As Boolean Implements IOperationInvoker.IsSynchronous
+                Get
+                    Return True
+                End Get
+            End Property
+
+            Public Function AllocateInputs() As Object() Implements IOperationInvoker.AllocateInputs
+                Return New Object(Operation.GetParameters.Length - 1) {}
+            End Function
+
+            Public Function Invoke(Instance As Object, Inputs() As Object, ByRef Outputs() As Object) As Object Implements IOperationInvoker.Invoke
+                Outputs = New Object() {}
+                Return Services.Answer(Operation, Inputs)
+            End Function
+
+            Public Function InvokeBegin(Instance As Object, Inputs() As Object, Callback As AsyncCallback, State As Object) As IAsyncResult Implements IOperationInvoker.InvokeBegin
+                Throw New NotSupportedException
+            End Function
+
+            Public Function InvokeEnd(Instance As Object, ByRef Outputs() As Object, Result As IAsyncResult) As Object Implements IOperationInvoker.InvokeEnd
+                Throw New NotSupportedException
+            End Function
+        End Class
+    End Class
+
+    ''' <summary>
+    ''' The dashboard's plugin (PluginDefinition in the program, which Mono cannot load: a field of
+    ''' WPF's BitmapImage type). The forms ask it only for their table's communication columns: none
+    ''' here; any other call throws NotSupportedException.
+    ''' </summary>
+    Private Class TestPlugin
+        Inherits RealProxy
+
+        Public Sub New()
+            MyBase.New(GetType(IPluginDefinitionInterface))
+        End Sub
+
+        Public Overrides Function Invoke(Message As IMessage) As IMessage
+            Dim Method = CType(Message, IMethodCallMessage)
+            If Method.MethodName <> NameOf(IPluginDefinitionInterface.GetCommunicationInfo) Then Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
+            Return New ReturnMessage(New List(Of CommunicationInfo), Nothing, 0, Method.LogicalCallContext, Method)
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' The services every record card calls as it opens: the lookup cache, the documents of its
+    ''' communication menu, the audit of the record opened, its user tabs and user data.
+    ''' </summary>
+    Private Shared ReadOnly CardServices As (String, String)() = {("UserField", "Dashboard"), ("UserData", "Dashboard"), ("CacheManager", "Dashboard"), ("AuditEntry", "Dashboard"), ("DocumentManager", "Dashboard")}
+
+    ''' <summary>The session a form opens in, with the plugin the console has.</summary>
+    Private Shared Function OpenSession(CustomerNo As Integer, FunctionKey As String, FunctionName As String) As V4FormSession
+        Dim Session As New V4FormSession(CustomerNo, FunctionKey, FunctionName)
+        Common.PluginDefinition = CType(New TestPlugin().GetTransparentProxy, IPluginDefinitionInterface)
+        Return Session
+    End Function
+
+    Private Shared Function Lookup(Of T As DataObjectLookupRowBase)(ParamArray Rows As T()) As DataObjectLookupBase(Of T)
+        Return New DataObjectLookupBase(Of T)(Rows.ToList)
+    End Function
+
+    <Fact>
+    Public Sub ActivityRateCard_OpenedFromTheConsoleList_SavesTheChangedChargeThroughTheService()
+        Dim Ledger As New dtoLedgerCodeLookup With {.ID = Guid.NewGuid, .LedgerCodeDsc = "Tuition", .LedgerCodeShortDsc = "TU"}
+        Dim Funding As New dtoFundingLookup With {.ID = Guid.NewGuid, .FundingDsc = "Standard"}
+        Dim Rate As New tblActivityRate With {.ActivityRateDsc = "Piano 30 minutes", .ActivityRateType = "T", .ChargeType = "H",
+                                              .MultiActivityDiscountType = "N", .BandType = "N", .LedgerCodeID = Ledger.ID.Value}
+        Dim Saved As tblActivityRate = Nothing
+
+        Dim Services As New DataServices
+        Services.Answers("GetActivityRate") = Function(Args) If(CType(Args(1), Guid) = Rate.ActivityRate, Rate, Nothing)
+        Services.Answers("UpdateActivityRate") = Function(Args)
+                                                      Saved = CType(Args(2), tblActivityRate)
+                                                      Return Nothing
+                                                  End Function
+        Services.Answers("LedgerCodeLK") = Function(Args) Lookup(Ledger)
+        Services.Answers("FundingLK") = Function(Args) Lookup(Funding)
+
+        Using Session As V4FormSession = OpenSession(90418, "ActivityRate", "Activity Charges")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("ActivityRate", "Education"), ("LedgerCode", "EducationFinance"), ("Funding", "Education"), ("ParameterFinance", "Finance"))
+
+            ' The console's list of charges, as the console hands it on with a listed row.
+            Dim ConsoleList As New BindingList(Of dtoActivityRateLookup) From {New dtoActivityRateLookup With {.ID = Rate.ActivityRate, .ActivityRateDsc = Rate.ActivityRateDsc, .ActivityRateType = "T"}}
+            Dim Card As New Tortenix.Dashboard.frmActivityRate
+            Try
+                Card.Display(formDisplayType.Properties, Rate.ActivityRate, ConsoleList)
+                Assert.True(Card.Exists)
+                Dim Description = Card.Controls.Find("txtActivityRateDsc", True).Single
+                Assert.Equal("Piano 30 minutes", Description.Text)
+
+                Description.Text = "Piano 45 minutes"
+                Assert.True(Card.Modified)
+                Card.tbRecordCardBaseToolBarManager.Tools("Save").PerformClick()
+
+                Assert.NotNull(Saved)
+                Assert.Equal(Rate.ActivityRate, Saved.ActivityRate)
+                Assert.Equal("Piano 45 minutes", Saved.ActivityRateDsc)
+                Assert.False(Card.Modified)
+            Finally
+                Card.Close()
+                Card.Dispose()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GroupCard_OpenedFromTheConsoleList_ShowsTheGroup()
+        Dim Group As New tblGroup
+        Group.tblContact = New tblContact With {.ContactID = Group.GroupId, .ContactName = "Junior Strings", .Individual = False, .isGroup = True}
+
+        Dim Services As New DataServices
+        Services.Answers("GetGroup") = Function(Args) If(CType(Args(1), Guid) = Group.GroupId, Group, Nothing)
+
+        Using Session As V4FormSession = OpenSession(90419, "Group", "Groups")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("Group", "Education"), ("GroupWaitingList", "Education"), ("ParameterEducation", "Education"), ("Genre", "Education"),
+                            ("BillingType", "Education"), ("VatCode", "EducationFinance"), ("LedgerCode", "EducationFinance"), ("Teacher", "Education"),
+                            ("Department", "Education"), ("Area", "Education"), ("Funding", "Education"), ("ActivityRate", "Education"), ("Subject", "Education"),
+                            ("LeaveReason", "Education"), ("CoachRoute", "Education"), ("ResourceGroup", "Education"))
+
+            Dim ConsoleList As New BindingList(Of dtoGroupLookup) From {New dtoGroupLookup With {.ID = Group.GroupId, .Name = "Junior Strings"}}
+            Dim Card As New Tortenix.Dashboard.frmGroup
+            Try
+                Card.Display(formDisplayType.Properties, Group.GroupId, ConsoleList)
+
+                Assert.True(Card.Visible)
+                Assert.True(Card.Exists)
+                Assert.Equal("Junior Strings", Card.Controls.Find("txtGroupName", True).Single.Text)
+                Assert.False(Card.Modified)
+            Finally
+                Card.Close()
+                Card.Dispose()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SubscriptionCard_OpenedFromTheConsoleList_ShowsTheSubscription()
+        Dim Subscription As New tblSubscription With {.Name = "Orchestra Membership"}
+
+        Dim Services As New DataServices
+        Services.Answers("GetSubscription") = Function(Args) If(CType(Args(1), Guid) = Subscription.SubscriptionId, Subscription, Nothing)
+
+        Using Session As V4FormSession = OpenSession(90420, "Subscription", "Subscriptions")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("Subscription", "Education"), ("ParameterEducation", "Education"), ("ActivityRate", "Education"), ("BillingType", "Education"),
+                            ("LedgerCode", "EducationFinance"), ("Department", "Education"), ("LeaveReason", "Education"))
+
+            Dim ConsoleList As New BindingList(Of dtoSubscriptionLookup) From {New dtoSubscriptionLookup With {.ID = Subscription.SubscriptionId, .Name = "Orchestra Membership"}}
+            Dim Card As New Tortenix.Dashboard.frmSubscription
+            Try
+                Card.Display(formDisplayType.Properties, Subscription.SubscriptionId, ConsoleList)
+
+                Assert.True(Card.Visible)
+                Assert.True(Card.Exists)
+                Assert.Equal("Orchestra Membership", Card.Controls.Find("txtSubscriptionName", True).Single.Text)
+                Assert.False(Card.Modified)
+            Finally
+                Card.Close()
+                Card.Dispose()
+            End Try
+        End Using
+    End Sub
+
+End Class
