@@ -57,8 +57,6 @@ Partial Public Class GroupMemberViewModel
         Return New ServerReplyContext(False)
     End Function
 
-        ' The member lookup must be loaded, because the calculation is delegated to it.
-        Return Await LKGroupMemberViewModel.Recalculate(AcademicYearTerm)
     Public Async Function LoadPupilDiaryAsync() As Task(Of ServerReplyContext)
         ' The mask is 1 + 2 + 4 + 8 = 15, all four bits, where a plain item load uses only 1.
         Return Await LoadLKActivityItemAsync(NameOf(LKGroupMemberViewModel), 1 + 2 + 4 + 8)

@@ -392,7 +392,7 @@ Partial Public Class GroupMemberViewModel
     Public Overrides Async Function BeforeUpdateUserCodeAsync() As Task(Of ServerReplyContext)
 
         ' Always reports success, so this class adds no checks of its own before an update.
-        Return New ServerReplyContext
+        Return New ServerReplyContext(True)
     End Function
 
     Public Overrides Sub BeforeGetItem()
@@ -425,8 +425,10 @@ Partial Public Class GroupMemberViewModel
 #Region "Calculation Engine"
 
     Protected Friend Overrides Async Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput))
-        Dim ServerReply As New ServerObjectReplyContext(Of CalculationOutput)
-        Return ServerReply
+
+
+        ' The member lookup must be loaded, because the calculation is delegated to it.
+        Return Await LKGroupMemberViewModel.Recalculate(AcademicYearTerm)
 
     End Function
 

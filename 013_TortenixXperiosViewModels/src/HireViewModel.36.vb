@@ -343,6 +343,87 @@ Partial Public Class HireViewModel
         Throw New NotSupportedException("TuitionApplicantViewModel handles pupil lookup")
     End Function
 
+    ''' <summary>
+    ''' Returns at once, with no reply, when m_Logged is set. Otherwise the hire is reloaded first,
+    ''' because the deposit, rate and remission steps below read the refreshed hire and pupil
+    ''' activity data.
+    ''' </summary>
+    Public Overrides Async Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
+        If m_Logged Then Exit Function
+
+        'Refresh data
+        'ordered according to hire
+        'ensure remission applied correctly to Hire and PupilActivity data
+        Await LoadHireAsync()
+
+        'Then reload data that depend on Hire and PupilActivity layers
+        'Ensure deposit value is updated
+        m_HasDeposit = Nothing
+        'Need to ensure that the rate is correctly reflected by the hire transaction
+        Await ApplyActivityRateAsync(ForceApply:=True)
+
+        'Just before completing the Create/Save Hire Command (to Web API) 
+        'ensure that the remission basket, items and evidence are updated for this Hire
+        If Remission IsNot Nothing Then
+            ' Remission assessments are only refreshed when a remission is set, so hires without
+            ' one make no extra call.
+            Await GetRemissionAssessmentsAsync(True)
+        End If
+
+        RaisePropertyChanged(NameOf(ResourceAssignmentsLoaded))
+        RaisePropertyChanged(NameOf(ResourceAssignments))
+
+        ' Dropping the cached applicant makes the next read of TuitionApplicantViewModel start a
+        ' fresh load instead of returning data from before the save.
+        m_TuitionApplicantViewModel = Nothing
+
+
+        ' The service type behaviour runs last, so it sees the hire, rate and remission data
+        ' already refreshed.
+        Await ServiceTypeCustomBehaviour.AfterUpdateUserCodeAsync()
+
+        ' SaveDataAsync goes on to clear Modified only on a reply that reports success.
+        Return New ServerReplyContext
+    End Function
+
+    ' Set when the hire's after-update work is not to run; nothing in this program sets it.
+    Private m_Logged As Boolean
+    ' Whether the hire has a deposit; cleared after each save, as the deposit may have changed.
+    Private m_HasDeposit As Boolean?
+
+    ''' <summary>
+    ''' How the hire is calculated, by its service type (see ServiceTypeCategory).
+    ''' </summary>
+    Public ReadOnly Property ServiceTypeCustomBehaviour As HireServiceTypeCustomBehaviour
+        Get
+            If m_ServiceTypeCustomBehaviour Is Nothing Then m_ServiceTypeCustomBehaviour = New HireServiceTypeCustomBehaviour(Me)
+            Return m_ServiceTypeCustomBehaviour
+        End Get
+    End Property
+    Private m_ServiceTypeCustomBehaviour As HireServiceTypeCustomBehaviour
+
+    ''' <summary>
+    ''' The hire takes its activity rate's terms, as on choosing the rate (PropertyModified):
+    ''' delivery offered where the rate offers it, a deposit where the rate asks one. Without
+    ''' ForceApply a hire that already has delivery or a deposit set keeps its own choice; a term
+    ''' that already matches the rate is left alone, so nothing is marked changed for it.
+    ''' </summary>
+    Private Function ApplyActivityRateAsync(ForceApply As Boolean) As Task
+        If ActivityRate Is Nothing Then Return Task.CompletedTask
+        If Not ForceApply AndAlso (DeliveryOffered OrElse DepositRequired) Then Return Task.CompletedTask
+        If DeliveryOffered <> ActivityRate_OfferDelivery Then DeliveryOffered = ActivityRate_OfferDelivery
+        If DepositRequired <> ActivityRate_RequestDeposit Then DepositRequired = ActivityRate_RequestDeposit
+        Return Task.CompletedTask
+    End Function
+
+    ''' <summary>
+    ''' The hire's remission evidence, read again when Reload is set or none is held yet.
+    ''' </summary>
+    Private Async Function GetRemissionAssessmentsAsync(Reload As Boolean) As Task(Of ServerReplyContext)
+        If Reload Then RemissionEvidenceViewModelCollection = Nothing
+        Return Await LoadHireRemissionEvidenceAsync()
+    End Function
+
 #End Region
 
 #Region "Hire Specific"
@@ -365,7 +446,7 @@ Partial Public Class HireViewModel
     Public Async Function LoadAssignmentsAsync() As Task(Of ServerReplyContext)
 
         If Me.ResourceAssignmentViewModelCollection IsNot Nothing Then
-            Return New ServerReplyContext()
+            Return New ServerReplyContext(True)
         End If
 
         Dim lookup As ServerReplyContext = Await ParentCollection.LoadAssignmentsAsync(Me.HireID)
@@ -381,6 +462,33 @@ Partial Public Class HireViewModel
     Public Async Function LoadHireRemissionEvidenceAsync() As Task(Of ServerReplyContext)
         Return Await LoadEvidenceAsync()
     End Function
+
+    Public Async Function LoadHireAsync() As Task(Of ServerReplyContext)
+
+        ' A HireID at its default value has no hire to reload, so this reports success without
+        ' calling the lookup.
+        If Me.HireID = Nothing Then
+            Return New ServerReplyContext(True)
+        End If
+        ' Hires are reloaded through the parent collection with the same assignment filter, so
+        ' sibling hires stay in step.
+        Dim operation = Await Me.ParentCollection.LoadLookupHiresAsync(False, ResourceAssignmentFilter)
+
+        Return operation
+
+
+    End Function
+
+    ''' <summary>
+    ''' The list of hires the hire was loaded into: those of its service type category awaiting
+    ''' their resources (IsAwaitingProvide), or Nothing for any other list.
+    ''' </summary>
+    Public ReadOnly Property ResourceAssignmentFilter As ServiceTypeCategoryEnum?
+        Get
+            If IsAwaitingProvide Then Return ServiceTypeCategory
+            Return Nothing
+        End Get
+    End Property
 
     ''' <summary>
     ''' Consent visibility is raised whenever the pupil's consent collection changes, so the view
@@ -409,9 +517,14 @@ Partial Public Class HireViewModel
 
     End Function
 
+    ''' <summary>
+    ''' The reply from the service type behaviour is passed back unchanged, whether it was cancelled
+    ''' or not.
+    ''' </summary>
     Protected Friend Overrides Async Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput))
-        Dim ServerReply As New ServerObjectReplyContext(Of CalculationOutput)
-        Return ServerReply
+        Dim calculate As ServerObjectReplyContext(Of CalculationOutput) = Await Me.ServiceTypeCustomBehaviour.CalculateValuesAsync(AcademicYearTerm)
+        If calculate.Cancel Then Return calculate
+        Return calculate
     End Function
 
     Public Async Function DefineEditStartDateAsync() As Task(Of ServerReplyContext)

@@ -73,9 +73,42 @@ Partial Public MustInherit Class PupilActivityViewModel
 #Region " Functions "
 
     ''' <summary>
-    ''' Works out the activity's fees for the given academic year term (all terms when Nothing).
+    ''' Works out the activity's fees for the given academic year term (all terms when Nothing). A
+    ''' pupil activity is a tuition application unless its kind says otherwise: its values go to the
+    ''' data server's tuition applicant calculation, where it has no activity rate its fee stands as
+    ''' the cost, and a calculated fee is put on the activity (CalculationOutput). The reply goes
+    ''' back as it came, a failed one included.
     ''' </summary>
-    Protected Friend MustOverride Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput)) Implements IPupilActivityViewModel.CalculateValuesAsync
+    Protected Friend Overridable Async Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput)) Implements IPupilActivityViewModel.CalculateValuesAsync
+        Dim Model = TryCast(ItemModelBase, PupilActivityModel)
+        Dim Params As New TuitionApplicantCalculateFeeParams With {
+            .AcademicYear = AcademicYear.GetValueOrDefault,
+            .AcademicYearTerm = AcademicYearTerm,
+            .StartDate = StartDate.GetValueOrDefault,
+            .FinishDate = FinishDate,
+            .ServiceType = ServiceType,
+            .Cost = Fee,
+            .ActivityRate = ActivityRate,
+            .Subsidy = Subsidy,
+            .Remission = Remission,
+            .DiscountCodeID = DiscountCodeID,
+            .Discount = Discount,
+            .Bursary1Amt = Bursary1Amt,
+            .Bursary2Amt = Bursary2Amt,
+            .Debtor = Debtor.GetValueOrDefault,
+            .PupilID = PupilID,
+            .VATCode = VATCode.GetValueOrDefault,
+            .ActivityPlan = Model?.ActivityPlan,
+            .VenueID = Model?.VenueID,
+            .ProspectusItem = TryCast(Model, TuitionApplicantModel)?.ProspectusItem,
+            .TuitionApplicant = ActivityID}
+
+        Using Proxy As New Global.Tortenix.Galsania.DataProxy.CalculationManagerProxy
+            Dim Reply = Await Proxy.TuitionApplicant_CalculateFeeAsync(Params)
+            If Reply.Success Then CalculationOutput = Reply.ReplyObject
+            Return Reply
+        End Using
+    End Function
 
 #End Region
 

@@ -111,8 +111,4 @@ Partial Public Class StudyMemberViewModel
         Return src
     End Function
 
-    Protected Friend Overrides Async Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput))
-        Return Await ParentCollection.CalculateValue_ItemsAsync(Me, SelectedStudy, AcademicYearTerm)
-    End Function
-
 End Class

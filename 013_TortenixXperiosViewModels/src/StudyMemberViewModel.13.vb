@@ -462,8 +462,17 @@ Partial Public Class StudyMemberViewModel
     End Function
 
     Protected Friend Overrides Async Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput))
-        Return Await CalculateAsync()
+        Return Await ParentCollection.CalculateValue_ItemsAsync(Me, SelectedStudy, AcademicYearTerm)
     End Function
+
+    ''' <summary>
+    ''' The study the member belongs to, as its lookup (Study_StudyLK).
+    ''' </summary>
+    Public ReadOnly Property SelectedStudy As LKStudyViewModel
+        Get
+            Return Study_StudyLK
+        End Get
+    End Property
 
     ''' <summary>
     ''' The service type lookup comes from the ServiceType_ServiceTypeLK member.

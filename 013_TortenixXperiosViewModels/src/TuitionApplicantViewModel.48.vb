@@ -470,7 +470,7 @@ Public Partial Class TuitionApplicantViewModel
     Public Overrides Async Function BeforeUpdateProcessUserCodeAsync() As Task(Of ServerReplyContext)
 
         ' No extra checks run before update for tuition applicants, so this always succeeds.
-        Dim srpRetVal = New ServerReplyContext
+        Dim srpRetVal = ServerReplyContext.Successful
 
         Return srpRetVal
 
@@ -557,7 +557,7 @@ Public Partial Class TuitionApplicantViewModel
 
     Protected Friend Overrides Async Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput))
 
-        Dim srpRetVal As New ServerObjectReplyContext(Of CalculationOutput)
+        Dim srpRetVal = Await MyBase.CalculateValuesAsync(AcademicYearTerm)
 
         Return srpRetVal
 

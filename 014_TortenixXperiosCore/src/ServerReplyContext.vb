@@ -19,6 +19,23 @@ Public Class ServerReplyContext
         Abort = False
     End Sub
 
+    ''' <summary>
+    ''' A reply that reports the given outcome, with no error detail.
+    ''' </summary>
+    Public Sub New(Success As Boolean)
+        Me.New()
+        Me.Success = Success
+    End Sub
+
+    ''' <summary>
+    ''' A new reply that reports success.
+    ''' </summary>
+    Public Shared ReadOnly Property Successful As ServerReplyContext
+        Get
+            Return New ServerReplyContext
+        End Get
+    End Property
+
     <DataMember>
     Public Property Success As Boolean Implements IServerReplyContext.Success
 
@@ -33,6 +50,15 @@ Public Class ServerReplyContext
 
     <DataMember>
     Public Property Abort As Boolean Implements IServerReplyContext.Abort
+
+    ''' <summary>
+    ''' Whether the reply was abandoned (Abort), under the name the fee calculation's callers read.
+    ''' </summary>
+    Public ReadOnly Property Cancel As Boolean
+        Get
+            Return Abort
+        End Get
+    End Property
 
     ''' <summary>
     ''' Drops any subclass payload. ErrorContext is shared with the copy, not cloned.
