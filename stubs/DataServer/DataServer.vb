@@ -17,7 +17,7 @@ Imports Microsoft.Data.Sqlite
 Imports Newtonsoft.Json
 Imports Tortenix.Xperios.Models
 
-Public Class DataServer
+Partial Public Class DataServer
     Implements IDisposable
 
     ' Dates are kept as text in one fixed form, so that comparing the text compares the dates.
@@ -118,6 +118,7 @@ Public Class DataServer
                 Execute(Db, "CREATE TABLE IF NOT EXISTS tblSyncTables(TableName nvarchar(128) Not NULL Primary Key, VersionNo Int)")
                 Execute(Db, "CREATE TABLE IF NOT EXISTS tblDeleteLog(TableName text Not NULL, RecordID text Not NULL, DeletedDateTime datetime Not NULL)")
 
+                If Controller.Equals("CalculationManager", StringComparison.OrdinalIgnoreCase) Then Return CalculateFee(Db, Action, Body, Status)
                 Select Case Controller.ToLowerInvariant & "/" & Action.ToLowerInvariant
                     Case "connectionmanager/checkconnection"
                         Return New ServerReplyContext
