@@ -84,6 +84,24 @@ Partial Public Class ConsoleViewModel
         tmpToolBarItemColletion.Add(New ToolBarItem With {.ToolBarItemKey = "Training", .ToolBarDsc = XperiosLanguage.GetLanguageString("Menu_OnlineTraining", "Online Training"), .ToolBarItemType = ToolBarItem.ToolBarItemTypeEnum.ButtonWithSideText, .ToolBarToolTip = XperiosLanguage.GetLanguageString("OnlineTraining_ToolTip", "Click to open your online training"), .ToolBarItemVisibleAction = Nothing, .ToolBarItemVisible = True})
         tmpToolBarItemColletion.Add(New ToolBarItem With {.ToolBarItemKey = "OnlineResource", .ToolBarDsc = XperiosLanguage.GetLanguageString("Menu_OnlineResource", "Online Resource"), .ToolBarItemType = ToolBarItem.ToolBarItemTypeEnum.ButtonWithSideText, .ToolBarToolTip = XperiosLanguage.GetLanguageString("OnlineResource_ToolTip", "Click to open your online resources"), .ToolBarItemVisibleAction = Nothing, .ToolBarItemVisible = True})
 
+        'Initialise Assistant View Models and the Desktop Tasks View Model (before the menu shows, as a menu press uses them)
+        XperiosViewModel.DesktopTasksViewModel = New DesktopTasksViewModel()
+        ClientAssistantViewModel = New AssistantViewModel(TortenixEnums.AssistanceOperationModeEnum.AssistanceManager)
+        ClientAssistantViewModel.SetDisplayContainerViewModel(DisplayContainerViewModel)
+        ClientAssistantViewModel.InitialiseViewModel()
+        Await ClientAssistantViewModel.InitialiseDataloadAsync()
+        ClientAssistantViewModel.IssueViewModelCollection.ToolBarItem = (From TmpObj In tmpToolBarItemColletion Where TmpObj.ToolBarItemKey = "Assistance").FirstOrDefault
+        ClientAssistantViewModel.CloseAction = AddressOf CloseClientAssistant
+
+        UserAssistantViewModel = New AssistantViewModel(TortenixEnums.AssistanceOperationModeEnum.AssistanceRequired)
+        UserAssistantViewModel.SetDisplayContainerViewModel(DisplayContainerViewModel)
+        UserAssistantViewModel.InitialiseViewModel()
+        Await UserAssistantViewModel.InitialiseDataloadAsync()
+        ' Index 0 is the single Assistance item defined above. Reordering that collection changes
+        ' what this binds to.
+        UserAssistantViewModel.IssueViewModelCollection.ToolBarItem = HamburgerHelpMenuItems(0)
+        UserAssistantViewModel.CloseAction = AddressOf CloseUserAssistant
+
         ' Both collections are complete before the change notifications are raised, so bound menus
         ' never see a partly built list.
         HamburgerMenuItems = tmpToolBarItemColletion
@@ -128,29 +146,11 @@ Partial Public Class ConsoleViewModel
         End If
 
         'Initialise Desktop Tasks
-        XperiosViewModel.DesktopTasksViewModel = New DesktopTasksViewModel()
         Await XperiosViewModel.DesktopTasksViewModel.DefineXperiosTasksAsync()
         ' The task counts are refreshed each minute from here on, as the user tasks start in V5.
         If Bootstrapper.RunBackgroundThreads Then Task.Run(Function() XperiosViewModel.DatabaseManagerViewModel.RunXperiosTasksMonitorLoopAsync(_cts.Token))
         ' This is not awaited, so the cache update runs in the background while startup continues.
         Task.Run(AddressOf InitialiseEverydayDataCacheUpdateTaskAsync)
-
-        'Initialise Assistant View Models
-        ClientAssistantViewModel = New AssistantViewModel(TortenixEnums.AssistanceOperationModeEnum.AssistanceManager)
-        ClientAssistantViewModel.SetDisplayContainerViewModel(DisplayContainerViewModel)
-        ClientAssistantViewModel.InitialiseViewModel()
-        Await ClientAssistantViewModel.InitialiseDataloadAsync()
-        ClientAssistantViewModel.IssueViewModelCollection.ToolBarItem = (From TmpObj In tmpToolBarItemColletion Where TmpObj.ToolBarItemKey = "Assistance").FirstOrDefault
-        ClientAssistantViewModel.CloseAction = AddressOf CloseClientAssistant
-
-        UserAssistantViewModel = New AssistantViewModel(TortenixEnums.AssistanceOperationModeEnum.AssistanceRequired)
-        UserAssistantViewModel.SetDisplayContainerViewModel(DisplayContainerViewModel)
-        UserAssistantViewModel.InitialiseViewModel()
-        Await UserAssistantViewModel.InitialiseDataloadAsync()
-        ' Index 0 is the single Assistance item defined above. Reordering that collection changes
-        ' what this binds to.
-        UserAssistantViewModel.IssueViewModelCollection.ToolBarItem = HamburgerHelpMenuItems(0)
-        UserAssistantViewModel.CloseAction = AddressOf CloseUserAssistant
 
         ' The all-f user ID is excluded. The notice is shown when no version is stored or when the
         ' stored one differs from the running assembly version.

@@ -397,6 +397,7 @@ Partial Public Class ConsoleViewModel
 				RaisePropertyChanged(NameOf(ShowAccountsPanel))
 				If ShowAccountsPanel Then
 					Task.Run(Async Function()
+								 Await DatabaseManagerViewModel.LoadUserAccountListModelAsync()
 							 End Function)
 				End If
 			End If
@@ -1024,6 +1025,7 @@ Partial Public Class ConsoleViewModel
 				RecordCardVM.SetRootViewModel(RecordCardVM)
 				RecordCardVM.ToolbarCoordinator.RefreshToolbarInline()
 				Task.Run(Async Function()
+							 Await LKVM.InitialLoadLookupItemsAsync()
 						 End Function)
 				' The mode switches only after every piece has loaded, so the early exits above
 				' leave DisplayMode unchanged.
@@ -1074,8 +1076,10 @@ Partial Public Class ConsoleViewModel
 			CType(VM, IUpdateableViewModel).StartScreenUpdate("Loading...", 0)
 			Task.Run(Async Function()
 						 Try
+							 Await VM.InitialiseDataloadAsync()
 						 Catch ex As Exception
 						 End Try
+						 CType(VM, IUpdateableViewModel).EndScreenUpdate()
 					 End Function)
 		Catch ex As Exception
 			DisplayErrorMessage(LoadView_Label, ViewFor_Label & " " & SelectedMenuItem.ItemKey & " " & NotImplementedError_Label & " - " & ex.Message, True)

@@ -294,9 +294,10 @@ Public Class DisplayContainerViewModel
         MainDisplayPanel.StartSession()
         MainDisplayPanel.ViewModel = NewRcViewModel
         NewRcViewModel.RecordCardViewModelInitialise(LKViewModelCollection?.CurrentLKModel, MenuItem)
-        ' With no current lookup row, a multi-record card loads its own selection and that server
-        ' reply is returned. All other paths return an empty reply.
-        If LKViewModelCollection?.CurrentLKModel Is Nothing AndAlso MenuItem.ItemType <> MenuCommandType.SingleRecordCard Then
+        ' The card loads the current lookup row's record, or with no row a multi-record card loads
+        ' its own selection, and that server reply is returned. A single record card with no row
+        ' returns an empty reply.
+        If LKViewModelCollection?.CurrentLKModel IsNot Nothing OrElse MenuItem.ItemType <> MenuCommandType.SingleRecordCard Then
             ' We need to load the control at this point
             Dim Response As ServerReplyContext = Await NewRcViewModel.LoadSelectedRecordCardAsync
             CType(MainDisplayPanel.View, IDisplayPanelChild).SetDataContext(NewRcViewModel)
