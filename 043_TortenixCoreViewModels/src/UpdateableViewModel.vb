@@ -640,15 +640,21 @@ Partial Public MustInherit Class UpdateableViewModel
   End Function
 
   ''' <summary>
-  ''' Asks whether to save a modified screen: Cancel (-1) returns False, Yes (1) saves and returns
-  ''' whether the save succeeded, No carries on without saving. An unmodified screen returns True.
+  ''' Asks whether to save a modified screen: Cancel (-1) returns False, Yes (1) saves once
+  ''' OKToSaveAsync passes and returns whether the save succeeded, a refusal being shown; No carries
+  ''' on without saving. An unmodified screen returns True.
   ''' </summary>
   Public Overrides Async Function UpdateRequiredAsync() As Task(Of Boolean)
     If Not Modified Then Return True
     Dim Response As Integer = Await QuestionAsync("Update Required to " & ItemTypeDsc, "Would you like to save changes?", True)
     If Response = -1 Then Return False
     If Response = 1 Then
-      Dim UpdateReply As ServerReplyContext = Await SaveDataAsync()
+      Dim UpdateReply As ServerReplyContext = Await OKToSaveAsync()
+      If UpdateReply.Success Then
+        UpdateReply = Await SaveDataAsync()
+      Else
+        DisplayErrorMessage("Save", UpdateReply.ErrorContext, True, Nothing)
+      End If
       Return UpdateReply.Success
     End If
     Return True
