@@ -12,8 +12,9 @@ Imports Tortenix.Xperios.WPF
 ''' <summary>
 ''' Splash window that decides what happens after start-up. It sets DialogResult from a background
 ''' task, so it must be opened with ShowDialog. True means carry on to the console, database
-''' selection or registration. False means stop, either because an update was launched or because
-''' initialisation failed.
+''' selection or registration (with more than one database, or none, after the database manager's
+''' window). False means stop: an update was launched, initialisation failed or that window was
+''' cancelled.
 ''' </summary>
 Public Class winSplash
     Private UpdateProcessed As Boolean = False
@@ -279,12 +280,12 @@ Public Class winSplash
 
                          Case > 1
                              Xperios.ViewModels.XperiosViewModel.ConsoleViewModel.DisplayMode = ConsoleViewDisplayModeEnum.SelectDatabase
-                             Dispatcher.Invoke(Sub() DialogResult = True)
+                             Dispatcher.Invoke(Sub() DialogResult = GetConnection())
 
                              Exit Function
                          Case Else
                              Xperios.ViewModels.XperiosViewModel.ConsoleViewModel.SetViewToRegisterDatabase()
-                             Dispatcher.Invoke(Sub() DialogResult = True)
+                             Dispatcher.Invoke(Sub() DialogResult = GetConnection())
 
                              Exit Function
                      End Select
