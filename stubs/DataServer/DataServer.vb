@@ -17,7 +17,7 @@ Imports Microsoft.Data.Sqlite
 Imports Newtonsoft.Json
 Imports Tortenix.Xperios.Models
 
-Public Class DataServer
+Partial Public Class DataServer
     Implements IDisposable
 
     ' Dates are kept as text in one fixed form, so that comparing the text compares the dates.
@@ -76,6 +76,7 @@ Public Class DataServer
     End Function
 
     Private Sub Serve(Context As HttpListenerContext)
+        If Context.Request.Headers("x-ms-version") IsNot Nothing OrElse Context.Request.QueryString("sv") IsNot Nothing Then ServeBlob(Context) : Return
         Dim Status As Integer = 200
         Dim Reply As Object
         Try
@@ -129,6 +130,8 @@ Public Class DataServer
                         Return GetFullTableList(Db, DatabaseFile)
                     Case "configuration/selectsummary"
                         Return New ServerModelListReplyContext(Of IBaseModel) With {.ModelList = SelectSummary(Db)}
+                    Case "releasenote/selectlatest", "advert/selectcurrent", "sqlmanager/checkdeleteallowed" : Return ConsoleRoute(Db, Controller & "/" & Action, Query)
+                    Case "azureblobmanager/readtext", "azureblobmanager/savetext", "azureblobmanager/readbytearray", "azureblobmanager/savebytearray", "azureblobmanager/deleteblob", "azureblobmanager/listtortenixcontainer", "azureblobmanager/getcontainersecureuri", "azureblobmanager/getconnectionstring" : Return BlobRoute(Action, Query, Body)
                 End Select
 
                 For RouteNo = 0 To Routes.Length - 1
