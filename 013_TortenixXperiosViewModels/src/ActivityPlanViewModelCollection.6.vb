@@ -90,6 +90,219 @@ Partial Public Class ActivityPlanViewModelCollection
                 End Using
                 Return New CommandReplyContext(True)
 
+            Case "EditActivityPlan"
+                'check if we need to use a Diary WaitCursor
+                Using ToolbarCoordinator.BeginScope
+                    ' The mode is set before PrepareToEditActivityPlanAsync runs, so the
+                    ' preparation sees EditMode.
+                    ActivityPlanMode = ActivityPlanModeEnum.EditMode
+                    Await CurrentListViewModel.PrepareToEditActivityPlanAsync()
+
+                    'check if we need to create a new entry
+                    If CurrentListViewModel.ActivityPlanYearViewModelCollection.CurrentListViewModel Is Nothing Then
+                        ' A teacher-owned schedule needs at least one contract with
+                        ' StartedActivities = 0 before a new year entry is created.
+                        If ScheduleOwnerType = ScheduleOwnerTypeEnum.Teacher AndAlso
+                            Me.AvailableTeacherContractLK.Where(Function(cn) Not cn.Archive).FirstOrDefault Is Nothing Then
+
+                            DisplayMessage("Create Activity Plan", "Before creating a Teacher activity you must first define at least one Contract for this Teacher")
+                            Return New CommandReplyContext(True)
+
+                        End If
+
+                        ' This is reached only when no year entry is current, so a new year is
+                        ' created rather than edited.
+                        Await CreateNewActivityPlanYearAsync(CurrentListViewModel)
+
+                    Else
+                        Await CurrentListViewModel.ActivityPlanYearViewModelCollection.CurrentListViewModel.EnsureItemLoadedAsync
+                        ' EditActivityPlan clears SelectedWeekStart before preparing the year
+                        ' for editing. EditRecurrence leaves it as it is.
+                        CurrentListViewModel.ActivityPlanYearViewModelCollection.CurrentListViewModel.SelectedWeekStart = Nothing
+                        CurrentListViewModel.ActivityPlanYearViewModelCollection.CurrentListViewModel.PrepareForEdit()
+
+                    End If
+
+                    ToolbarCoordinator.RequestToolbarRefresh
+                End Using
+
+                Return New CommandReplyContext(True)
+
+            Case "EditRecurrence"
+                Using ToolbarCoordinator.BeginScope
+
+                    ' The plan must load first. On failure the command stops before the mode
+                    ' changes.
+                    Dim data = Await CurrentListViewModel.EnsureItemLoadedAsync
+                    If Not (data.Success) Then
+                        DisplayErrorMessage("Get Activity Plan Year", data.ErrorContext)
+                        Return New CommandReplyContext(True)
+                    End If
+
+                    ' The mode is set before the preparation, as in EditActivityPlan.
+                    ActivityPlanMode = ActivityPlanModeEnum.EditRecurrenceMode
+                    Await CurrentListViewModel.PrepareToEditActivityPlanAsync()
+
+                    'check if we need to create a new entry
+                    If CurrentListViewModel.ActivityPlanYearViewModelCollection.CurrentListViewModel Is Nothing Then
+                        If ScheduleOwnerType = ScheduleOwnerTypeEnum.Teacher AndAlso
+                            Me.AvailableTeacherContractLK.Where(Function(cn) Not cn.Archive).FirstOrDefault Is Nothing Then
+
+                            DisplayMessage("Create Activity Plan", "Before creating a Teacher activity you must first define at least one Contract for this Teacher")
+                            Return New CommandReplyContext(True)
+
+                        End If
+
+                        Await CreateNewActivityPlanYearAsync(CurrentListViewModel)
+
+                    Else
+                        Await CurrentListViewModel.ActivityPlanYearViewModelCollection.CurrentListViewModel.EnsureItemLoadedAsync
+                        CurrentListViewModel.ActivityPlanYearViewModelCollection.CurrentListViewModel.PrepareForEdit()
+
+                    End If
+                    ToolbarCoordinator.RequestToolbarRefresh
+                End Using
+                Return New CommandReplyContext(True)
+
+            Case "DeleteActivity"
+                'check if we need to use a Diary WaitCursor
+                Using ToolbarCoordinator.BeginScope
+                    'now need to make sure that this activity is not already attached to a pupil in the future years
+                    Dim activityPlanYearProxy As New ActivityPlanYearProxy
+
+                    Try
+                        Dim retPlans = Await activityPlanYearProxy.ActivityPlanYearLookupByActivityPlanAsync(CurrentListViewModel.ActivityPlan)
+                        If Not (retPlans.Success) Then
+                            ' DirectCast only succeeds if the object from ToServerReplyContext
+                            ' is a CommandReplyContext. Any other type throws
+                            ' InvalidCastException.
+                            Return DirectCast(CObj(retPlans.ToServerReplyContext), CommandReplyContext)
+                        End If
+
+                        ' Years the lookup returns that VmList already holds are skipped, so
+                        ' each year is built only once.
+                        For Each plan In retPlans.ModelList
+                            'make sure we dont include the current year - ie dont check against itself
+                            If Not (CurrentListViewModel.ActivityPlanYearViewModelCollection.VmList.Any(Function(apy) apy.ActivityPlanYear = plan.ActivityPlanYear)) Then
+                                Dim new_tmp_ap = New ActivityPlanYearViewModel(CurrentListViewModel.ActivityPlanYearViewModelCollection, True, Nothing,
+                                New LKActivityPlanYearViewModel() With {.LKActivityPlanYearModel = plan}, False)
+                            End If
+                        Next
+                    Finally
+                        ' The proxy is disposed in Finally, so it is also released on the
+                        ' early return when the lookup fails.
+                        activityPlanYearProxy?.Dispose()
+                    End Try
+
+
+                    ' Any year that already has an end date blocks deletion. The user is
+                    ' pointed to ending the activity instead.
+                    If CurrentListViewModel.ActivityPlanYearViewModelCollection.VmList.Any(Function(apv) apv.HasEndDate) Then
+                        DisplayMessage("Delete Activity", "There are previous year details held for this Activity.  Rather than delete you will need to add an End Date of last Year")
+                        Return New CommandReplyContext(True)
+                    End If
+
+                    Dim questionPupilResults As ServerReplyContext = Nothing
+
+                    Dim retPupilList = Await CurrentListViewModel.LoadPupilListLookupAsync()
+
+                    ' A pupil counts as still assigned while WithdrawalReason is
+                    ' NoLeaveReasonID.
+                    If CurrentListViewModel.PupilActivityViewModelCollection.VmList.Where(Function(pa) pa.WithdrawalReason = PupilActivityLeaveReasonEnum.NoLeaveReasonID).Count <> 0 Then
+                        DisplayMessage("Delete Activity", "There are pupils assigned to this Activity.  These will need to be withdrawn before you can delete the activity")
+                        Return New CommandReplyContext(True)
+                    End If
+
+                    'we check if there are children for other years.
+                    'if so then it is probably because the user is just hoping to remove this specific year from the series
+                    For Each pa In CurrentListViewModel.ActivityPlanYearViewModelCollection.VmList
+                        ' The check on the next line reads PupilActivityViewModelCollection
+                        ' after it is loaded for year pa, so it must run straight after this
+                        ' load.
+                        Dim retYearPupils = Await CurrentListViewModel.LoadPupilListLookupAsync(pa)
+                        If CurrentListViewModel.PupilActivityViewModelCollection.VmList.Where(Function(pp) pp.WithdrawalReason = PupilActivityLeaveReasonEnum.NoLeaveReasonID).Any Then
+                            ' Years before the current AcademicYearNo need a finish date. The
+                            ' current year and later years need their pupils cancelled.
+                            If pa.AcademicYear_AcademicYearNo < AcademicYearNo Then
+                                DisplayMessage("Delete Activity", "There are pupils assigned to this Activity in previous years. You will need to add a finish date to the activity rather than delete it")
+
+                            Else
+                                DisplayMessage("Delete Activity", "There are pupils assigned to this Activity in future years. You will need to cancel these before you can delete this Activity")
+
+                            End If
+
+                            Return New CommandReplyContext(True)
+                        End If
+
+                        ' Now check for diary items
+                        questionPupilResults = Await DiaryViewModelCollection.GetDiaryByActivityPlanYearLookupAsync(pa.ActivityPlanYear)
+
+                        If questionPupilResults.Success Then
+                            ' Only entries for this year that carry a task result block
+                            ' deletion. A made-up entry or one already in a processed pay
+                            ' claim stops the command.
+                            For Each sb In DiaryViewModelCollection.VmList.Where(Function(dv) dv.ActivityPlanYear = pa.ActivityPlanYear AndAlso dv.TaskResult IsNot Nothing)
+                                'ok these records are locked away as they are made up or what
+                                If sb.MadeUp Then
+                                    DisplayMessage("Delete Activity", "This Activity has diary entries that have an assigned Task Result and a scheduled Makeup - Please remove these before deleting this activity")
+                                    Return New CommandReplyContext(True)
+
+                                ElseIf sb.PayClaimProcessed IsNot Nothing Then
+                                    DisplayMessage("Delete Activity", "This Activity has diary entries that have been processed as part of a pay claim - Please add a finish date grearter than the last entry paid")
+                                    Return New CommandReplyContext(True)
+
+                                End If
+                            Next
+
+                        Else
+                            ' A failed diary lookup ends the loop. Later years are not
+                            ' checked, and the flow goes on to the confirmation question.
+                            Exit For
+                        End If
+
+                    Next
+
+                    'check the currently visible years for resource availability
+                    Dim ret = Question("Activity Delete", "This will delete the activity and all associated information such as diary records for this and any following years - Proceed?")
+
+                    ' Nothing is removed unless the user confirms.
+                    If ret = True Then
+
+                        Using sUpdate As New UnitOfScreenUpdate(ParentViewModel, "Deleting", 1, 2)
+                            'remove all pupil activities
+                            For Each pa In CurrentListViewModel.PupilActivityViewModelCollection.VmFilteredList.Where(Function(pvm) pvm.IsTuitionApplicantType)
+                                If pa.IsTuitionApplicantType Then
+                                    'Here we need to clear the plan from the application if its not linked to a student
+                                    Await CType(pa, TuitionApplicantViewModel).EnsureItemLoadedAsync
+                                    CType(pa, TuitionApplicantViewModel).ActivityPlan = Nothing
+                                End If
+                            Next
+
+                            ' DeleteActivityPlanAsync runs on the item model, so it is loaded
+                            ' first if it is missing.
+                            If CurrentListViewModel.ItemModel Is Nothing Then
+                                Dim retactivityPlan = Await CurrentListViewModel.EnsureItemLoadedAsync
+                            End If
+
+                            Dim reply = Await CurrentListViewModel.DeleteActivityPlanAsync
+
+                            If Not (reply.Success) Then
+                                DisplayErrorMessage("Delete Activity", reply.ErrorContext)
+                                Return New CommandReplyContext(True)
+                            End If
+
+                            RootViewModel.Modified = True
+                            ' After a delete the current record moves to the last item in the
+                            ' list.
+                            RefreshCollectionList(DataEnums.SetCurrentRecordEnum.SetToLast)
+
+                        End Using
+                    End If
+
+                    ToolbarCoordinator.RequestToolbarRefresh
+                End Using
+                Return New CommandReplyContext(True)
+
             Case "ViewActivity"
                 Using ToolbarCoordinator.BeginScope
                     If CurrentListViewModel IsNot Nothing Then
@@ -155,6 +368,143 @@ Partial Public Class ActivityPlanViewModelCollection
                 RefreshCollectionList(DataEnums.SetCurrentRecordEnum.CurrentRecord)
                 Return New CommandReplyContext(True)
 
+            ' The prerequisites are checked in order: service type, ledger code, activity,
+            ' then a primary contract for a teacher owner. The first one missing stops the
+            ' command.
+            Case "AddActivityPlan"
+                'double check that we have at least one Service Type code set up
+                If Me.AvailableServiceTypeLK.Count = 0 Then
+                    DisplayMessage("Create Activity Plan", "Before creating an activity you must first create at least one Relevant Service Type")
+                    Return New CommandReplyContext(True)
+                End If
+
+                'double check that we have at least one Ledger Code
+                If Me.AvailableLedgerCodeLK.Count = 0 Then
+                    DisplayErrorMessage("Create Activity Plan", "You need to create at least one Ledger Code", True)
+                    Return New CommandReplyContext(True)
+                End If
+
+                'double check that we have at least one Activity set up
+                If Me.AvailableActivityLK.Count = 0 Then
+                    DisplayErrorMessage("Create Activity Plan", "You need to create at least one Activity Code", True)
+                    Return New CommandReplyContext(True)
+                End If
+
+                If ScheduleOwnerType = ScheduleOwnerTypeEnum.Teacher AndAlso
+                    AvailableTeacherContractLK.Where(Function(cn) cn.PrimaryContract).FirstOrDefault Is Nothing Then
+
+                    DisplayMessage("Create Activity Plan", "Before creating a Teacher activity you must first define at least one Primary Contract for this Teacher")
+                    Return New CommandReplyContext(True)
+                End If
+
+                'now set up the school lookup list
+                await CreateNewActivityAsync(ActivityPlanModeEnum.CreateMode, Nothing)
+                Return New CommandReplyContext(True)
+
+            Case "CommitActivity"
+                'Double check that the list of teachers does not contain duplicates
+                'When the user adds details from Activity Popup the verification is done.
+                'If the user changes a diary teacher there is also validation provided in the Diary Teacher VM
+                'However if the user clicks to remove a teacher, then the validation that removes duplicate teachers
+                'in the VM is not triggered. Thus the need here for further verification
+                If EditDiaryInfoViewModel.DiaryTeacherList.Select(Function(dt) dt.LKTeacherViewModel?.ID).Distinct.Count <> EditDiaryInfoViewModel.DiaryTeacherList.Count Then
+                    DisplayErrorMessage("Create/Amend Activity Plan", "You have added a duplicate Teacher - please remove to continue", True)
+                    Return New CommandReplyContext(True)
+
+                End If
+
+                'ensure max 2 teachers is met
+                'teacher add button hidden in view and behind the scenes in command
+
+                Using ToolbarCoordinator.BeginScope
+                    If ActivityPlanMode = ActivityPlanModeEnum.CreateMode Then
+                        ' In create mode a venue is required unless the service type category
+                        ' is 11. Category 10 also needs an activity rate on the current year.
+                        If NewActivityPlanViewModel.VenueID Is Nothing AndAlso
+                            NewActivityPlanViewModel.ServiceType_ServiceTypeCategory <> 11 Then
+
+                            'we just leave for now to check that this changed
+                            DisplayErrorMessage("Create Activity Plan", "Please select a School or Centre Venue", True)
+                            Return New CommandReplyContext(True)
+                        ElseIf NewActivityPlanViewModel.ServiceType_ServiceTypeCategory = 10 AndAlso
+                               NewActivityPlanViewModel.ActivityPlanYearViewModelCollection.CurrentListViewModel.ActivityRate Is Nothing Then
+
+                            DisplayErrorMessage("Create Activity Plan", "Please select an Activity Rate", True)
+                            Return New CommandReplyContext(True)
+
+                        End If
+
+                        ' create an existing item model using this new one.
+                        Await CommitNewActivityAsync()
+
+                    Else
+                        Using sUpdate As New UnitOfScreenUpdate(Me, "Committing Activity Plan", 1, 2)
+                            Dim retCommitPupilList = Await CurrentListViewModel.LoadPupilListLookupAsync()
+
+                            ' Finishing an activity needs every pupil withdrawn on or before
+                            ' EndDate, in this year and in later years. If a check fails,
+                            ' EndDate is cleared so the plan is not committed with it.
+                            If CurrentListViewModel.EndDate IsNot Nothing Then
+                                Using activityPlanYearProxy As New ActivityPlanYearProxy
+                                    Dim retPlans = Await activityPlanYearProxy.ActivityPlanYearLookupByActivityPlanAsync(CurrentListViewModel.ActivityPlan)
+                                    If Not (retPlans.Success) Then
+                                        Return DirectCast(CObj(retPlans.ToServerReplyContext), CommandReplyContext)
+                                    End If
+
+                                    For Each plan In retPlans.ModelList
+                                        'make sure we dont include the current year - ie dont check against itself
+                                        If Not (CurrentListViewModel.ActivityPlanYearViewModelCollection.VmList.Any(Function(apy) apy.ActivityPlanYear = plan.ActivityPlanYear)) Then
+                                            Dim new_tmp_ap = New ActivityPlanYearViewModel(CurrentListViewModel.ActivityPlanYearViewModelCollection, True, Nothing,
+                                            New LKActivityPlanYearViewModel() With {.LKActivityPlanYearModel = plan}, False)
+                                        End If
+                                    Next
+                                End Using
+
+                                Dim retFinishPupilList = Await CurrentListViewModel.LoadPupilListLookupAsync()
+
+                                ' A pupil blocks the finish if not withdrawn at all, or if the
+                                ' withdrawal date is later than EndDate.
+                                If CurrentListViewModel.PupilActivityViewModelCollection.VmList.Where(Function(pa) pa.WithdrawalReason = PupilActivityLeaveReasonEnum.NoLeaveReasonID OrElse
+                                                                                                         (pa.WithdrawalDate.HasValue AndAlso pa.WithdrawalDate.Value > CurrentListViewModel.EndDate.Value)).Count <> 0 Then
+                                    DisplayMessage("Finish Activity", "There are pupils assigned to this Activity who have not been withdrawn or are withdrawing after the Activity End Date.  These will need to be withdrawn before you can finish the activity")
+                                    CurrentListViewModel.EndDate = Nothing
+                                    Return New CommandReplyContext(True)
+                                End If
+
+                                ' Only years with a higher AcademicYearNo than the current one
+                                ' are checked here.
+                                For Each futureYear In CurrentListViewModel.ActivityPlanYearViewModelCollection.VmList.Where(Function(yr) yr.AcademicYear_AcademicYearNo > AcademicYearNo)
+                                    Dim retYearPupils = Await CurrentListViewModel.LoadPupilListLookupAsync(futureYear)
+                                    If CurrentListViewModel.PupilActivityViewModelCollection.VmList.Where(Function(pp) pp.WithdrawalReason = PupilActivityLeaveReasonEnum.NoLeaveReasonID).Any Then
+                                        DisplayMessage("Finish Activity", "There are pupils assigned to this Activity in future years. You will need to withdraw these before you can finish this Activity")
+                                        CurrentListViewModel.EndDate = Nothing
+                                        Return New CommandReplyContext(True)
+                                    End If
+                                Next
+                            End If
+
+                            ' The diary lookups are loaded before the commit, which may
+                            ' rebuild diary records.
+                            Dim retLookups = Await DiaryViewModelCollection.LoadLookupsAsync()
+
+                            ' True is passed only in EditRecurrenceMode, so a recurrence edit
+                            ' and a plain edit commit differently.
+                            Dim retCommit = Await CurrentListViewModel.CommitExistingActivityAsync(ActivityPlanMode = ActivityPlanModeEnum.EditRecurrenceMode)
+                            If Not (retCommit.Success) Then
+                                DisplayErrorMessage("Commit Activity Plan", retCommit.ErrorContext)
+                                Return New CommandReplyContext(True)
+                            End If
+                        End Using
+                    End If
+
+                    ' The mode returns to ViewMode after both the create path and the edit
+                    ' path.
+                    RootViewModel.Modified = True
+                    ActivityPlanMode = ActivityPlanModeEnum.ViewMode
+                    ToolbarCoordinator.RequestToolbarRefresh
+                End Using
+                Return New CommandReplyContext(True)
+
             Case "NextYear"
                 Using ToolbarCoordinator.BeginScope
                     ' The year moves by 1 and never past the highest number in AcademicYearLK.
@@ -213,6 +563,30 @@ Partial Public Class ActivityPlanViewModelCollection
 
                 Return New CommandReplyContext(True)
 
+            Case "SelectVenue"
+                'Open the select Venue popup
+                LKContactViewModelCollection = New LKContactViewModelCollection With {.FilterByType = True, .AutoSelect = False, .ShowAdditionalFilterArea = False}
+                LKContactViewModelCollection.IncludeSchools = True
+                LKContactViewModelCollection.IncludeCentres = True
+
+                ' School tuition service types exclude centres, and centre direct tuition
+                ' types exclude schools. Other types keep both.
+                If ServiceTypeModel.IsSchoolTuitionServiceType(CType(NewActivityPlanViewModel.ServiceType_ServiceTypeCategory, ServiceTypeModel.ServiceTypeCategoryEnum)) Then
+                    LKContactViewModelCollection.IncludeCentres = False
+                End If
+
+                If ServiceTypeModel.IsCentreDirectTuitionServiceType(CType(NewActivityPlanViewModel.ServiceType_ServiceTypeCategory, ServiceTypeModel.ServiceTypeCategoryEnum)) Then
+                    LKContactViewModelCollection.IncludeSchools = False
+                End If
+
+                LKContactViewModelCollection.VMLK = Nothing 'this should set off the filter
+                LKContactViewModelCollection.SelectedAction = AddressOf SelectedPopupContactList
+
+                ' FindVenueMode is left by ViewActivity, which returns to CreateMode rather
+                ' than ViewMode.
+                ActivityPlanMode = ActivityPlanModeEnum.FindVenueMode
+                Return New CommandReplyContext(True)
+
             Case "EditDiaryEntry" 'pushed from Diary Popup
                 Using ToolbarCoordinator.BeginScope 'check if we need to use a Diary WaitCursor
                     'check if we need to focus on the current diary Venue
@@ -242,6 +616,76 @@ Partial Public Class ActivityPlanViewModelCollection
 
             Case "Diarise"
                 await DiariseAsync
+                Return New CommandReplyContext(True)
+
+            Case "DeleteMakeup"
+                Using ToolbarCoordinator.BeginScope
+                    'Check if we insert the initial or Makeup lessons
+                    'check if we need to add a transaction record
+                    With DiaryViewModelCollection.CurrentVenueListViewModel.ActivityPlanYearViewModel.ParentCollection
+                        .Diarising = True
+                    End With
+
+                    ' Entries not yet inserted are sorted by Planned because the loop below
+                    ' carries a start time forward. A MadeUp entry's StartDateTime is kept in
+                    ' sdate and given to each later category 512 entry. A 512 entry that comes
+                    ' before any MadeUp entry gets Date.MinValue.
+                    Dim adding As List(Of DiaryViewModel) = (From dvm In DiaryViewModelCollection.VmList Where Not (dvm.MacIdInserted) Order By dvm.StartDateTime).ToList
+
+                    Dim sdate As Date = Date.MinValue
+
+                    ' Any makeup whose pay claim is processed stops the whole command before
+                    ' any entry is changed, so a partial removal never happens.
+                    For Each dm In adding.Where(Function(dv) dv.MakeUp)
+                        If dm.PayClaimProcessed IsNot Nothing Then
+                            DisplayMessage("Delete Makeup", "The Pay for this Diary Record has been processed and so cannot be deleted")
+                            Return New CommandReplyContext(True)
+                        End If
+                    Next
+
+                    For Each dm In adding
+
+                        Await dm.EnsureItemLoadedAsync
+
+                        If dm.ContactCategory = 512 Then
+                            dm.StartDateTime = sdate
+                            dm.RegisterKey = Nothing
+
+                        Else
+                            ' A MadeUp entry is reset and its start time remembered. A MakeUp
+                            ' entry loses its OriginalDiaryID link and its model is marked
+                            ' deleted, to be removed when the changes are saved.
+                            If dm.MadeUp Then
+                                dm.MadeUp = False
+                                sdate = dm.StartDateTime
+                            ElseIf dm.MakeUp Then
+                                dm.OriginalDiaryID = Nothing
+                                CType(dm.ItemModel, DiaryModel).MarkAsDeleted()
+                            End If
+
+                        End If
+                    Next
+
+                    'NOW If this is a school then run the appropriate date changes
+                    'If this is a 'registered' school diary only deal with changing the activity finish date
+                    If CurrentListViewModel.ServiceType_ServiceTypeCategory = 11 Then
+                        ' The school date update is posted to the UI thread, so it runs after
+                        ' this command has returned. Category 11 updates the school dates;
+                        ' every other category clears the unregistered school activity dates.
+                        Bootstrapper.UIThread_Context.Post(Sub(state) UpdateSchoolDates(adding), Nothing)
+                    Else
+                        Bootstrapper.UIThread_Context.Post(Sub(state) ClearUnregisteredSchoolActivityDates(adding), Nothing)
+                    End If
+
+                    RootViewModel.Modified = True
+
+                    With DiaryViewModelCollection.CurrentVenueListViewModel.ActivityPlanYearViewModel.ParentCollection
+                        .Diarising = False
+                    End With
+
+                    ToolbarCoordinator.RequestToolbarRefresh
+                End Using
+
                 Return New CommandReplyContext(True)
 
             Case "ReCalculate"

@@ -357,6 +357,16 @@ Partial Public Class ActivityPlanYearViewModel
         End Get
     End Property
 
+    ''' <summary>
+    ''' The year's academic year has ended (its year end is past): a plan with such a year has a
+    ''' history, and is ended rather than deleted.
+    ''' </summary>
+    Public ReadOnly Property HasEndDate As Boolean
+        Get
+            Return AcademicYear_AcademicYearLK IsNot Nothing AndAlso AcademicYear_AcademicYearLK.YearEnd < Date.Today
+        End Get
+    End Property
+
     <VSEditor("tblAcademicYear", "AcademicYearNo")>
     Public ReadOnly Property AcademicYear_AcademicYearNo As Integer
         Get

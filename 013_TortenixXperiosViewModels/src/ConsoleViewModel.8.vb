@@ -150,6 +150,7 @@ Partial Public Class ConsoleViewModel
         If UpdatedList.GetType Is GetType(List(Of BankHolidayModel)) Then
             'bank holiday list in xperios view model will have been updated so need to update the viewmodels in the schedule and clock view models       
             XperiosViewModel.BankHolidayModelList.Clear()
+            Await ScheduleViewModel.LoadBankHolidaysAsync()
         End If
 
         If UpdatedList.GetType Is GetType(List(Of AdvertModel)) Then

@@ -224,6 +224,16 @@ Partial Public Class DiaryViewModel
 
 #Region "Properties - Additional"
 
+    ''' <summary>
+    ''' The entry has been put on its owner's calendar (CommitDiaryChanges gives it a calendar);
+    ''' Delete Makeup works on the entries that are not yet.
+    ''' </summary>
+    Public ReadOnly Property MacIdInserted As Boolean
+        Get
+            Return Not String.IsNullOrEmpty(OwningCalendarId)
+        End Get
+    End Property
+
     Public Property OwningCalendarId As String
         Get
             Return m_OwningCalendarId

@@ -144,6 +144,14 @@ Public Interface IPupilActivityViewModel
     ''' Ensures the item is loaded before use and reports through ServerReplyContext.
     ''' </summary>
     Function EnsurePupilActivityItemLoadedAsync() As Task(Of ServerReplyContext)
+    ''' <summary>
+    ''' The lookup rows that link the activity to its plan's diary (ActivityPlanYearViewModel.CommitDiaryChanges).
+    ''' </summary>
+    ReadOnly Property LKTaskViewModelCollection As PupilActivityLinkViewModelCollection
+    ReadOnly Property WithdrawalReason As Guid
+    ReadOnly Property WithdrawalDate As Date?
+    ReadOnly Property LKProvisionViewModelCollection As PupilActivityLinkViewModelCollection
+    ReadOnly Property LKTrainingParticipantViewModelCollection As PupilActivityLinkViewModelCollection
 
     Property AcademicYearLK As List(Of LKAcademicYearViewModel)
     Property ActivityRateLK As List(Of LKActivityRateViewModel)

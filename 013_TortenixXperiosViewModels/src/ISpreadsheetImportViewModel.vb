@@ -23,5 +23,14 @@ Public Interface ISpreadsheetImportViewModel
     ReadOnly Property GetFirstErrorMessage As String
     Sub Reset()
     Property DataModelList As List(Of IImportModel)
+    ''' <summary>
+    ''' Reads the file's rows as records of SpreadsheetDataType (validated), each knowing this sheet
+    ''' as its ParentViewModel. ImportName and ImportTable name the import in its messages.
+    ''' </summary>
+    Function ImportSpreadsheetAsync(Filename As String, ImportName As String, ImportTable As String) As Task(Of List(Of IImportModel))
+    ''' <summary>
+    ''' Called once the rows have been taken: reports the sheet's first issue, if any.
+    ''' </summary>
+    Function CheckForImportCompletedAsync() As Task
 
 End Interface

@@ -10,6 +10,12 @@ Public Class ImportModelBase
     Public Property Validated As Boolean Implements IImportModel.Validated
 
     ''' <summary>
+    ''' The sheet that read this record (set by ImportSpreadsheetAsync).
+    ''' </summary>
+    <Import(InternalColumn:=True)>
+    Public Property ParentViewModel As ISpreadsheetImportViewModel
+
+    ''' <summary>
     ''' Each default is looked up only while Parent lacks it, so later rows reuse stored values.
     ''' The first failure reports through ErrorAction and returns False, and later dependencies
     ''' are not checked.

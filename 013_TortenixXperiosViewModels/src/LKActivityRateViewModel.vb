@@ -276,6 +276,16 @@ Public Class LKActivityRateViewModel
         End Get
     End Property
 
+    ''' <summary>
+    ''' A rate whose fee varies with the time given, charged by the hour (ActivityRateChargeBasis
+    ''' "H"): an external organisation's new plan year starts on the first of these.
+    ''' </summary>
+    Public ReadOnly Property IsVariableFee As Boolean
+        Get
+            Return ActivityRateChargeBasis = ActivityRateModel.ActivityRateChargeBasisEnum.HourlyRate
+        End Get
+    End Property
+
     Public ReadOnly Property ActivityRateChargeBasis As String Implements ILKActivityRateViewModel.ActivityRateChargeBasis
         Get
             If Bootstrapper.IsDesignMode OrElse LKActivityRateModel Is Nothing Then

@@ -123,10 +123,23 @@ Public Class LKContactActivityAttachmentViewModelCollection
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
 
-        ' The data proxy has no lookup for attachments (the loader's body stands in
-        ' LKContactActivityAttachmentViewModelCollection.Other.vb), so the list stays empty.
-        Dim Reply As New ServerReplyContext With {.Success = False, .ResultInformation = "No lookup for contact activity attachments."}
-        VMLK = New ObservableCollection(Of LKContactActivityAttachmentViewModel)
+        Dim Reply As ServerLKModelListReplyContext(Of LKContactActivityAttachmentModel) =
+                Await New ContactActivityAttachmentProxy().ContactActivityAttachmentLookupAsync(Predicate)
+
+        If Not Reply.Success Then
+            ' A failed lookup still leaves an empty list rather than Nothing, so the getter
+            ' does not start another load.
+            VMLK = New ObservableCollection(Of LKContactActivityAttachmentViewModel)
+        Else
+            VMLK = New ObservableCollection(Of LKContactActivityAttachmentViewModel)
+            For Each Srv As LKContactActivityAttachmentModel In Reply.ModelList
+                VMLK.Add(New LKContactActivityAttachmentViewModel With {
+                         .LKContactActivityAttachmentModel = Srv,
+                         .ParentCollection = Me
+                        })
+            Next
+        End If
+
         If AutoSelect AndAlso VMLK.Count > 0 Then
             ' An index of -1 selects the first shown, non-archived item.
             Await SetSelectedAsync(-1)

@@ -11,6 +11,51 @@ Partial Public MustInherit Class PupilActivityViewModel
   Private InvoiceLoaded As Boolean
 
   ''' <summary>
+  ''' Why the pupil left the activity (its LeaveReason), or PupilActivityLeaveReasonEnum.NoLeaveReasonID
+  ''' while the pupil has not been withdrawn; WithdrawalDate is the day the pupil finishes (FinishDate).
+  ''' </summary>
+  Public ReadOnly Property WithdrawalReason As Guid Implements IPupilActivityViewModel.WithdrawalReason
+    Get
+      Return If(LeaveReason, PupilActivityLeaveReasonEnum.NoLeaveReasonID)
+    End Get
+  End Property
+  Public ReadOnly Property WithdrawalDate As Date? Implements IPupilActivityViewModel.WithdrawalDate
+    Get
+      Return FinishDate
+    End Get
+  End Property
+
+  ''' <summary>
+  ''' The lookup rows that link a pupil activity to its plan's diary, which CommitDiaryChanges asks
+  ''' of a diary entry's owner: the activity's own lookup row, once it has one. A tuition place's
+  ''' link (its task), an exam place's (its provision) and a training place's (its participant row)
+  ''' are that one row.
+  ''' </summary>
+  Public ReadOnly Property LKTaskViewModelCollection As PupilActivityLinkViewModelCollection Implements IPupilActivityViewModel.LKTaskViewModelCollection
+    Get
+      Return New PupilActivityLinkViewModelCollection(LKViewModel)
+    End Get
+  End Property
+  Public ReadOnly Property LKProvisionViewModelCollection As PupilActivityLinkViewModelCollection Implements IPupilActivityViewModel.LKProvisionViewModelCollection
+    Get
+      Return LKTaskViewModelCollection
+    End Get
+  End Property
+  Public ReadOnly Property LKTrainingParticipantViewModelCollection As PupilActivityLinkViewModelCollection Implements IPupilActivityViewModel.LKTrainingParticipantViewModelCollection
+    Get
+      Return LKTaskViewModelCollection
+    End Get
+  End Property
+
+  ''' <summary>
+  ''' A pupil activity's own checks before it is saved; the kinds add theirs (TuitionApplicantViewModel
+  ''' its finish date) and then run these. A pupil activity as such holds no rule, so it passes.
+  ''' </summary>
+  Friend Overridable Function ValidateAsync() As Task(Of ServerReplyContext)
+    Return Task.FromResult(New ServerReplyContext)
+  End Function
+
+  ''' <summary>
   ''' This is Protected Friend so that derived activity kinds and other code in this assembly can
   ''' set it.
   ''' </summary>

@@ -149,7 +149,7 @@ Partial Public Class TuitionApplicantViewModel
     End Function
 
 
-    Friend Async Function ValidateAsync() As Task(Of ServerReplyContext)
+    Friend Overrides Async Function ValidateAsync() As Task(Of ServerReplyContext)
 
         ' Only active ("A") records are checked. A null FinishDate passes. If StartDate or YearEnd
         ' is null, that comparison gives Nothing, which If treats as False, so that bound is
@@ -163,8 +163,9 @@ Partial Public Class TuitionApplicantViewModel
             Return oReply
         End If
 
-        ' The base class holds no further validation, so passing the date rule is success.
-        Return New ServerReplyContext
+        ' Base validation runs only after the date rule passes, so a date error is returned on its
+        ' own.
+        Return Await MyBase.ValidateAsync()
     End Function
 
     Public Async Function EnsureItemAndHireLoadedAsync() As Task(Of ServerReplyContext)

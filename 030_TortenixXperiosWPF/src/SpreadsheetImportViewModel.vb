@@ -568,6 +568,37 @@ Public Class SpreadsheetImportViewModel
         Return True
     End Function
 
+    ''' <summary>
+    ''' Opens Filename and reads its rows through ValidateExcelAsync; the records read come back,
+    ''' each with this sheet as its ParentViewModel. When no record comes back (the file can't be
+    ''' opened or isn't the template, or holds no rows), the first issue is shown here, as no record
+    ''' carries the sheet on to CheckForImportCompletedAsync.
+    ''' </summary>
+    Public Async Function ImportSpreadsheetAsync(Filename As String, ImportName As String, ImportTable As String) As Task(Of List(Of IImportModel)) Implements ISpreadsheetImportViewModel.ImportSpreadsheetAsync
+        SpreadsheetFileName = Filename
+        Workbook = Nothing
+        Dim Ret = Open(False)
+        If Not Ret.Success Then
+            ClearIssues()
+            LogIssue(-1, 0, "", $"{ImportName}: {Ret.ErrorContext.Message}")
+        ElseIf Await ValidateExcelAsync() AndAlso DataModelList.Count > 0 Then
+            For Each Item As ImportModelBase In DataModelList
+                Item.ParentViewModel = Me
+            Next
+            Return DataModelList
+        End If
+        Await CheckForImportCompletedAsync()
+        Return New List(Of IImportModel)
+    End Function
+
+    ''' <summary>
+    ''' Shows the first issue logged while the rows were read, if there was one.
+    ''' </summary>
+    Public Function CheckForImportCompletedAsync() As Task Implements ISpreadsheetImportViewModel.CheckForImportCompletedAsync
+        If IssuesFound > 0 Then BaseViewModel.DisplayErrorMessage(SpreadsheetName, GetFirstErrorMessage, True)
+        Return Task.CompletedTask
+    End Function
+
 #End Region
 
 End Class

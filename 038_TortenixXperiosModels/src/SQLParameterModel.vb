@@ -47,4 +47,12 @@ Public Class SQLParameterModel
     Public Property ParameterGuidValue As Guid
     <Runtime.Serialization.DataMember>
     Public Property ParameterDataType As String
+    ''' <summary>
+    ''' The value of a parameter of any other type (a string or a number), as V5's reports
+    ''' (049 TortenixReport) copy it from their SQL command, with its direction.
+    ''' </summary>
+    <Runtime.Serialization.DataMember>
+    Public Property Value As Object
+    <Runtime.Serialization.DataMember>
+    Public Property Direction As ParameterDirection = ParameterDirection.Input
 End Class

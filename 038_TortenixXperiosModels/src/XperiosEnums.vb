@@ -182,5 +182,9 @@ Public Class XperiosEnums
 		Place = ContactCategorySchool
 		Tuition = ContactCategorySchool
 		Venue = ContactCategoryCentre
+		' The plan year's diary names for a school's or centre's own session entries (their Owner is
+		' the school or centre).
+		SchoolClosed = ContactCategorySchool
+		CentreClosed = ContactCategoryCentre
 	End Enum
 End Class

@@ -69,4 +69,20 @@ Public Class ContactActivityAttachmentProxy
         Return New ServerReplyContext
     End Function
 
+    ''' <summary>
+    ''' The lookup rows of the attachments that are not deleted, by name; Predicate (as
+    ''' "ContactActivityAttachment = '...'" or "AttachmentName like '...%'") filters them on the server.
+    ''' </summary>
+    Public Async Function ContactActivityAttachmentLookupAsync(Optional Predicate As String = "") As Task(Of ServerLKModelListReplyContext(Of LKContactActivityAttachmentModel))
+        Dim Params As New Dictionary(Of String, SQLParamModel) From {{"Predicate", New SQLParamModel(Predicate)}}
+        Dim Reply = Await GetLookupListAsync(Of LKContactActivityAttachmentModel)("ContactActivityAttachment", Params).ConfigureAwait(False)
+        Dim LKReply As New ServerLKModelListReplyContext(Of LKContactActivityAttachmentModel)
+        If Reply.Success Then
+            LKReply.ModelList = Reply.ModelList
+        Else
+            LKReply.SetError(Reply.ErrorContext)
+        End If
+        Return LKReply
+    End Function
+
 End Class

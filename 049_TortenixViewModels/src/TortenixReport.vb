@@ -214,25 +214,22 @@ Public Class TortenixReport
     End Sub
 
     ''' <summary>
-    ''' Only name and value are copied, as input parameters. The model carries Boolean, Date and
-    ''' Guid values; a value of any other type goes with its name and type only. A command with
-    ''' no parameters gives an empty list.
+    ''' Only value, name and direction are copied. A command with no parameters gives a zero-length
+    ''' array.
     ''' </summary>
-    Private Function getSqlParameters(ByVal sqlCommand As SqlClient.SqlCommand) As List(Of SQLParameterModel)
+    Private Function getSqlParameters(ByVal sqlCommand As SqlClient.SqlCommand) As SQLParameterModel()
 
-        Dim ReplyObject As New List(Of SQLParameterModel)
+        Dim ReplyObject(sqlCommand.Parameters.Count - 1) As SQLParameterModel
+        Dim DataParametersIndex As Int16 = 0
         Dim SqlParameter As SqlClient.SqlParameter
         For Each SqlParameter In sqlCommand.Parameters
             With SqlParameter
-                If TypeOf .Value Is Boolean Then
-                    ReplyObject.Add(New SQLParameterModel(.ParameterName, CBool(.Value), GetType(Boolean)))
-                ElseIf TypeOf .Value Is Date Then
-                    ReplyObject.Add(New SQLParameterModel(.ParameterName, CDate(.Value), GetType(Date)))
-                ElseIf TypeOf .Value Is Guid Then
-                    ReplyObject.Add(New SQLParameterModel(.ParameterName, CType(.Value, Guid), GetType(Guid)))
-                Else
-                    ReplyObject.Add(New SQLParameterModel With {.ParameterName = SqlParameter.ParameterName, .ParameterDataType = If(SqlParameter.Value Is Nothing, "", SqlParameter.Value.GetType.ToString)})
-                End If
+                Dim SQLParam As New SQLParameterModel
+                SQLParam.Value = .Value
+                SQLParam.ParameterName = .ParameterName
+                SQLParam.Direction = .Direction
+                ReplyObject(DataParametersIndex) = SQLParam
+                DataParametersIndex += 1
             End With
         Next
         Return ReplyObject
@@ -380,7 +377,7 @@ Public Class TortenixReport
             SQLcommandmodel.Commandtext = Me.m_ReportSQLCommand.CommandText
             SQLcommandmodel.CommandTimeout = Me.m_ReportSQLCommand.CommandTimeout
             SQLcommandmodel.isProceedure = (Me.m_ReportSQLCommand.CommandType = System.Data.CommandType.StoredProcedure)
-            SQLcommandmodel.SQLParameterModels = getSqlParameters(m_ReportSQLCommand)
+            SQLcommandmodel.SQLParameterModels = getSqlParameters(m_ReportSQLCommand).ToList
             Dim ReportDataCreationReply = Await SQLProxy.ExecuteSelectQueryAsync(SQLcommandmodel)
 
             If ReportDataCreationReply.Success Then

@@ -17,7 +17,7 @@ Imports Microsoft.Data.Sqlite
 Imports Newtonsoft.Json
 Imports Tortenix.Xperios.Models
 
-Public Class DataServer
+Partial Public Class DataServer
     Implements IDisposable
 
     ' Dates are kept as text in one fixed form, so that comparing the text compares the dates.
@@ -129,6 +129,8 @@ Public Class DataServer
                         Return GetFullTableList(Db, DatabaseFile)
                     Case "configuration/selectsummary"
                         Return New ServerModelListReplyContext(Of IBaseModel) With {.ModelList = SelectSummary(Db)}
+                    Case "contactactivityattachment/lookuplist"
+                        Return LookupList(Db, "ContactActivityAttachment", "AttachmentName", Body)
                 End Select
 
                 For RouteNo = 0 To Routes.Length - 1
@@ -185,7 +187,7 @@ Public Class DataServer
         Dim ModelType = ModelAssembly.GetType("Tortenix.Xperios.Models." & Name & "Model", False, True)
         Dim Create = ModelType?.GetMethod("GetCreateSQLite", BindingFlags.Public Or BindingFlags.Static, Nothing, {GetType(Boolean)}, Nothing)
         If ModelType Is Nothing OrElse Not GetType(IBaseModel).IsAssignableFrom(ModelType) Then Return Nothing
-        If Create Is Nothing AndAlso Not GetType(RecordCardBaseModel).IsAssignableFrom(ModelType) Then Return Nothing
+        If Create Is Nothing AndAlso Not GetType(RecordCardBaseModel).IsAssignableFrom(ModelType) AndAlso Not GetType(ListBaseModel).IsAssignableFrom(ModelType) Then Return Nothing
         Table = New ModelTable With {.ModelType = ModelType, .CreateSQL = If(Create Is Nothing, GetCreateFromProperties(ModelType), CType(Create.Invoke(Nothing, {False}), List(Of String)))}
         Table.TableName = Regex.Match(Table.CreateSQL(0), "CREATE\s+TABLE\s+\[?(\w+)", RegexOptions.IgnoreCase).Groups(1).Value
         For Each Prop In ModelType.GetProperties(BindingFlags.Public Or BindingFlags.Instance)
@@ -196,8 +198,9 @@ Public Class DataServer
     End Function
 
     ''' <summary>
-    ''' The table of a record model that has no GetCreateSQLite (the configuration: one record on the
-    ''' server, which no local cache holds, so it goes into no tblSyncTables): a column for each of
+    ''' The table of a record or list model that has no GetCreateSQLite (the configuration, one record
+    ''' on the server; a contact activity's attachments), which no local cache holds, so it goes into
+    ''' no tblSyncTables: a column for each of
     ''' the model's own properties, keyed on the one named as the model, and the columns that every
     ''' GetCreateSQLite ends with.
     ''' </summary>
