@@ -1,0 +1,170 @@
+Imports System.IO
+Imports System.Runtime.Remoting.Messaging
+Imports System.Runtime.Remoting.Proxies
+Imports System.Threading
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.ViewModels
+Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
+Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
+Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
+Imports Xunit
+
+' Jobs whose first-commit bodies came back (issue 16), run through 013's view models against the
+' data server's stand-in (stubs/DataServer), with the state a picked database leaves set up as
+' DatabaseManagerViewModel sets it (as ViewModelDataTests does).
+<Collection("LocalDatabase")>
+Public Class RestoredJobsTests
+    Implements IDisposable
+
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-restored-" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly Server As StandInServer
+    Private ReadOnly RunBackgroundThreads As Boolean = Bootstrapper.RunBackgroundThreads
+    Private ReadOnly IsDesignMode As Boolean = Bootstrapper.IsDesignMode
+    Private ReadOnly Customer As New CustomerModel With {.CustomerID = Guid.NewGuid, .CustomerNo = 300000 + New Random().Next(1, 99999), .APIKey0 = Guid.NewGuid}
+    Private ReadOnly Platform As New TestPlatform
+
+    Public Sub New()
+        Server = New StandInServer(Path.Combine(Folder, "server"))
+        Tortenix.Core.BaseProxy.InternetConnection = True
+        ProxyHelper.DataProxyAssembly = GetType(CreditReasonProxy).Assembly
+        Bootstrapper.IsDesignMode = False
+        Bootstrapper.Bind(Of IErrorLogProxy, ErrorLogProxy)()
+        Bootstrapper.RunBackgroundThreads = False
+        ' The platform's UI calls, as App_Startup binds them (here a stand-in that keeps the errors).
+        Bootstrapper.PlatformHelper = CType(Platform.GetTransparentProxy(), IPlatformHelper)
+        XperiosViewModel.DatabaseManagerViewModel = New DatabaseManagerViewModel
+        XperiosViewModel.ConsoleViewModel = New ConsoleViewModel
+        XperiosViewModel.CurrentConfiguration = New Configuration_SelectSummaryModel With {.StartAcademicYearMonth = 9, .EducationSystem = ConfigurationModel.EducationSystemEnum.English}
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        LocalDatabase.CloseConnections().Wait(10000)
+        Bootstrapper.RunBackgroundThreads = RunBackgroundThreads
+        Bootstrapper.IsDesignMode = IsDesignMode
+        Bootstrapper.PlatformHelper = Nothing
+        Server.Dispose()
+        Try
+            Directory.Delete(Folder, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+
+    Private Async Function PickDatabaseAsync() As Task
+        Using Master As New CustomerProxy(True)
+            Dim Saved = Await Master.UpdateCustomerModelAsync(Customer)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        ProxyHelper.CustomerNo = Customer.CustomerNo
+        ProxyHelper.CustomerAPIKey = Customer.APIKey0.ToString.ToUpper
+        XperiosViewModel.CurrentCustomerModel = Customer
+        XperiosViewModel.CurrentUserModel = New UserModel With {.UserID = Guid.NewGuid, .LicenceAllocated = True, .ContactModel = New ContactModel With {.ContactID = Guid.NewGuid}, .UserRightModels = New List(Of UserRightModel)}
+        Dim Contact As New ZendevioContactViewModel With {.ZendevioContactModel = New ZendevioContactModel}
+        Contact.ZendevioID = Guid.NewGuid
+        XperiosViewModel.ZendevioContactViewModel = Contact
+        LocalDatabase.LocalDatabasePath = Path.Combine(Folder, "cache")
+        LocalDatabase.IsMobile = False
+        LocalDatabase.ForceResync = False
+        Dim Opened = Await LocalDatabase.OpenLocalDatabase(Customer.CustomerNo, False)
+        Assert.True(Opened.Success, Opened.ErrorContext?.Message)
+        LocalDatabase.IsNewDatabase = False
+        XperiosViewModel.DatabaseManagerViewModel.FirstSyncOfThisSession = True
+    End Function
+
+    ''' <summary>
+    ''' One pass of the sync loop the console starts, stopped as CloseDatabaseAsync stops it.
+    ''' </summary>
+    Private Async Function SyncOnceAsync() As Task
+        Dim Before = LocalDatabase.GetLastSyncDateTime().ReplyObject
+        LocalDatabase.CancellationTokenSource = New CancellationTokenSource
+        Dim Manager = XperiosViewModel.DatabaseManagerViewModel
+        Dim Syncing = Manager.ManageDatabaseSyncAsync(Sub(TableName, TableProgress, SyncProgress, Complete)
+                                                      End Sub)
+        Dim Deadline = Date.Now.AddSeconds(60)
+        Do Until LocalDatabase.GetLastSyncDateTime().ReplyObject > Before AndAlso Not LocalDatabase.SyncInProgress
+            Assert.True(Date.Now < Deadline, "The sync did not finish")
+            If Syncing.IsCompleted Then Assert.Fail("The sync loop ended: " & If(Syncing.IsFaulted, Syncing.Exception.ToString, Syncing.Result.ErrorContext?.Message))
+            Await Task.Delay(100)
+        Loop
+        Dim Shown = CType(XperiosViewModel.ConsoleViewModel, ConsoleViewModel)
+        Assert.Empty(Shown.ListNotifications.Select(Function(n) n.NotificationDsc))
+        LocalDatabase.CancellationTokenSource.Cancel()
+        Manager.AbortWorkerProcesses = True
+        Await Syncing
+    End Function
+
+    <Fact>
+    Public Async Function SyncOfBankHolidaysReloadsTheConsolesHolidayList() As Task
+        Await PickDatabaseAsync()
+        Dim Closure As New BankHolidayModel With {.BankHoliday = Guid.NewGuid, .HolidayDate = XperiosViewModel.AcademicYearStart.AddDays(45)}
+        Using Proxy As New BankHolidayProxy
+            Dim Saved = Await Proxy.UpdateBankHolidayModelListAsync(New List(Of BankHolidayModel) From {Closure})
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Dim Stale As New BankHolidayModel With {.BankHoliday = Guid.NewGuid, .HolidayDate = New Date(2001, 1, 1)}
+        XperiosViewModel.BankHolidayModelList.Clear()
+        XperiosViewModel.BankHolidayModelList.Add(Stale)
+
+        Await SyncOnceAsync()
+
+        Dim Holidays = XperiosViewModel.BankHolidayModelList
+        Assert.DoesNotContain(Stale, Holidays)
+        Assert.Contains(Holidays, Function(h) h.BankHoliday = Closure.BankHoliday AndAlso h.HolidayDate = Closure.HolidayDate)
+        ' The English holidays of the academic years 2021 to 2025 come with them: Christmas 2021
+        ' falls on a Saturday and is kept on Monday 27 December, Boxing Day on Tuesday 28.
+        Assert.Contains(Holidays, Function(h) h.HolidayDate = New Date(2021, 12, 27))
+        Assert.Contains(Holidays, Function(h) h.HolidayDate = New Date(2021, 12, 28))
+        Assert.Contains(Holidays, Function(h) h.HolidayDate = New Date(2025, 4, 18))
+        Assert.DoesNotContain(Holidays, Function(h) h.HolidayDate = New Date(2021, 12, 25))
+        Assert.Empty(Platform.Errors)
+    End Function
+
+    <Fact>
+    Public Async Function AttachmentLookupListsTheServersAttachmentsByName() As Task
+        Await PickDatabaseAsync()
+        Dim Activity = Guid.NewGuid
+        Using Proxy As New ContactActivityAttachmentProxy
+            Dim Saved = Await Proxy.UpdateContactActivityAttachmentModelListAsync({"Report.pdf", "Receipt.pdf", "Photo.jpg"}.Select(Function(Name) New ContactActivityAttachmentModel With {.ContactActivityAttachment = Guid.NewGuid, .ContactActivity = Activity, .AttachmentName = Name, .AttachmentType = "F"}).ToList())
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Dim Lookup As New LKContactActivityAttachmentViewModelCollection
+
+        Dim Loaded = Await Lookup.LoadLookupItemsAsync("AttachmentName like 'Re%'")
+
+        Assert.True(Loaded.Success, Loaded.ErrorContext?.Message)
+        Assert.Equal({"Receipt.pdf", "Report.pdf"}, Lookup.VMLK.Select(Function(x) x.LKContactActivityAttachmentModel.AttachmentName).ToArray())
+        Dim Picked = Assert.Single(Lookup.VMLK, Function(x) x.LKContactActivityAttachmentModel.AttachmentName = "Report.pdf")
+        Assert.True((Await Lookup.LoadLookupItemsAsync("ContactActivityAttachment = '" & Picked.ID.ToString & "'")).Success)
+        Assert.Equal("Report.pdf", Assert.Single(Lookup.VMLK).LKContactActivityAttachmentModel.AttachmentName)
+    End Function
+
+    ''' <summary>
+    ''' The platform's UI calls (030's PlatformHelper in the program): error messages are kept, plain
+    ''' messages pass; any other call throws NotSupportedException.
+    ''' </summary>
+    Private Class TestPlatform
+        Inherits RealProxy
+
+        Public ReadOnly Errors As New Concurrent.ConcurrentQueue(Of String)
+
+        Public Sub New()
+            MyBase.New(GetType(IPlatformHelper))
+        End Sub
+
+        Public Overrides Function Invoke(Message As IMessage) As IMessage
+            Dim Method = CType(Message, IMethodCallMessage)
+            Select Case Method.MethodName
+                Case NameOf(IPlatformHelper.DisplayErrorMessage)
+                    Errors.Enqueue(Method.Args(0) & ": " & If(TryCast(Method.Args(1), IErrorContext)?.Message, If(TryCast(Method.Args(1), Exception)?.Message, Method.Args(1))))
+                Case NameOf(IPlatformHelper.DisplayMessage)
+                Case Else
+                    Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
+            End Select
+            Return New ReturnMessage(Nothing, Nothing, 0, Method.LogicalCallContext, Method)
+        End Function
+    End Class
+
+
+End Class
