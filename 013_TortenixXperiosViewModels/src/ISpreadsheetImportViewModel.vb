@@ -25,7 +25,8 @@ Public Interface ISpreadsheetImportViewModel
     Property DataModelList As List(Of IImportModel)
     ''' <summary>
     ''' Reads the file's rows as records of SpreadsheetDataType (validated), each knowing this sheet
-    ''' as its ParentViewModel. ImportName and ImportTable name the import in its messages.
+    ''' as its ParentViewModel. ImportName names the import in the message of a file that can't be
+    ''' opened; ImportTable, the records it fills, is the caller's note.
     ''' </summary>
     Function ImportSpreadsheetAsync(Filename As String, ImportName As String, ImportTable As String) As Task(Of List(Of IImportModel))
     ''' <summary>
