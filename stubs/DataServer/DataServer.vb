@@ -133,6 +133,8 @@ Partial Public Class DataServer
                         Return New ServerModelListReplyContext(Of IBaseModel) With {.ModelList = SelectSummary(Db)}
                     Case "releasenote/selectlatest", "advert/selectcurrent", "sqlmanager/checkdeleteallowed" : Return ConsoleRoute(Db, Controller & "/" & Action, Query)
                     Case "azureblobmanager/readtext", "azureblobmanager/savetext", "azureblobmanager/readbytearray", "azureblobmanager/savebytearray", "azureblobmanager/deleteblob", "azureblobmanager/listtortenixcontainer", "azureblobmanager/getcontainersecureuri", "azureblobmanager/getconnectionstring" : Return BlobRoute(Action, Query, Body)
+                    Case "contactactivityattachment/lookuplist"
+                        Return LookupList(Db, "ContactActivityAttachment", "AttachmentName", Body)
                 End Select
 
                 For RouteNo = 0 To Routes.Length - 1
@@ -189,7 +191,7 @@ Partial Public Class DataServer
         Dim ModelType = ModelAssembly.GetType("Tortenix.Xperios.Models." & Name & "Model", False, True)
         Dim Create = ModelType?.GetMethod("GetCreateSQLite", BindingFlags.Public Or BindingFlags.Static, Nothing, {GetType(Boolean)}, Nothing)
         If ModelType Is Nothing OrElse Not GetType(IBaseModel).IsAssignableFrom(ModelType) Then Return Nothing
-        If Create Is Nothing AndAlso Not GetType(RecordCardBaseModel).IsAssignableFrom(ModelType) Then Return Nothing
+        If Create Is Nothing AndAlso Not GetType(RecordCardBaseModel).IsAssignableFrom(ModelType) AndAlso Not GetType(ListBaseModel).IsAssignableFrom(ModelType) Then Return Nothing
         Table = New ModelTable With {.ModelType = ModelType, .CreateSQL = If(Create Is Nothing, GetCreateFromProperties(ModelType), CType(Create.Invoke(Nothing, {False}), List(Of String)))}
         Table.TableName = Regex.Match(Table.CreateSQL(0), "CREATE\s+TABLE\s+\[?(\w+)", RegexOptions.IgnoreCase).Groups(1).Value
         For Each Prop In ModelType.GetProperties(BindingFlags.Public Or BindingFlags.Instance)
@@ -200,8 +202,9 @@ Partial Public Class DataServer
     End Function
 
     ''' <summary>
-    ''' The table of a record model that has no GetCreateSQLite (the configuration: one record on the
-    ''' server, which no local cache holds, so it goes into no tblSyncTables): a column for each of
+    ''' The table of a record or list model that has no GetCreateSQLite (the configuration, one record
+    ''' on the server; a contact activity's attachments), which no local cache holds, so it goes into
+    ''' no tblSyncTables: a column for each of
     ''' the model's own properties, keyed on the one named as the model, and the columns that every
     ''' GetCreateSQLite ends with.
     ''' </summary>
