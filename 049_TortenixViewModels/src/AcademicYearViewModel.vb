@@ -561,10 +561,10 @@ Public Class AcademicYearViewModel : Inherits RecordCardBaseViewModel(Of Academi
     Public Overrides Async Function GetLookupItem() As System.Threading.Tasks.Task(Of ServerReplyContext)
         'Based on a Lookup Item - Get the Foreign Keys to relocate the correct ViewModel
         If LKViewModel Is Nothing Then
-            Using DataProxy As New PupilProxy
-                Dim ReplyContext As ServerModelListReplyContext(Of LKPupilModel) = Await DataProxy.PupilLookupByPupilIDAsync(ID, False)
+            Using DataProxy As New AcademicYearProxy
+                Dim ReplyContext As ServerLKModelReplyContext(Of LKAcademicYearModel) = Await DataProxy.AcademicYearLookupItemAsync(ID, False)
                 If ReplyContext.Success Then
-                    LKViewModel = CType(ReplyContext.ModelList(0), ILKBaseViewModel)
+                    LKViewModel = New LKAcademicYearViewModel With {.LKAcademicYearModel = ReplyContext.Model}
                     Await LoadLookups()
                 End If
                 Return ReplyContext

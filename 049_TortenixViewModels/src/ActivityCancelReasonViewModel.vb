@@ -369,15 +369,15 @@ Public Class ActivityCancelReasonViewModel
 
     '------------------------------------------------------------------------------------
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
-        ' Fetches only when no lookup view model is set yet, and takes the first element of
-        ' ModelList. Otherwise it returns an empty reply.
+        ' Fetches only when no lookup view model is set yet, and takes the returned activity cancel
+        ' reason lookup row. Otherwise it returns an empty reply.
         If LKViewModel Is Nothing Then
-            Using proxy As New PupilProxy
-                Dim Reply = Await proxy.PupilLookupByPupilIDAsync(ID, False)
+            Using proxy As New ActivityCancelReasonProxy
+                Dim Reply = Await proxy.ActivityCancelReasonLookupItemAsync(ID, False)
                 If Reply.Success Then
                     ' Once the fetch succeeds, the lookup view model is set and lookups are
                     ' loaded, so later calls skip the fetch.
-                    LKViewModel = Reply.ModelList(0)
+                    LKViewModel = New LKActivityCancelReasonViewModel With {.LKActivityCancelReasonModel = Reply.Model}
                     Await LoadLookups()
                 End If
                 Return Reply

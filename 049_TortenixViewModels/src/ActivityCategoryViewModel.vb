@@ -396,11 +396,11 @@ Public Class ActivityCategoryViewModel
 
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
         If LKViewModel Is Nothing Then
-            Using lkProxy As New PupilProxy()
+            Using lkProxy As New ActivityCategoryProxy()
 
-                Dim reply = Await lkProxy.PupilLookupByPupilIDAsync(ID, False)
+                Dim reply = Await lkProxy.ActivityCategoryLookupItemAsync(ID, False)
                 If reply.Success Then
-                    LKViewModel = reply.ModelList(0)
+                    LKViewModel = New LKActivityCategoryViewModel With {.LKActivityCategoryModel = reply.Model}
 
                     Await LoadLookups()
                 End If

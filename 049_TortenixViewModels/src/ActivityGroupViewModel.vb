@@ -374,16 +374,16 @@ Public Class ActivityGroupViewModel
     End Function
 
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
-        Dim lk As ServerModelListReplyContext(Of LKPupilModel)
+        Dim lk As ServerLKModelReplyContext(Of LKActivityGroupModel)
 
 
         ' Only fetches when no lookup view model is attached. Otherwise an empty default reply
         ' is returned.
         If Me.LKViewModel Is Nothing Then
-            Using dataProxy As New PupilProxy()
-                lk = Await dataProxy.PupilLookupByPupilIDAsync(Me.ID, False)
+            Using dataProxy As New ActivityGroupProxy()
+                lk = Await dataProxy.ActivityGroupLookupItemAsync(Me.ID, False)
                 If lk.Success Then
-                    Me.LKViewModel = lk.ModelList(0)
+                    Me.LKViewModel = New LKActivityGroupViewModel With {.LKActivityGroupModel = lk.Model}
                     Await Me.LoadLookups()
                 End If
                 Return lk

@@ -350,11 +350,11 @@ Public Class ActivityLevelViewModel
         If LKViewModel IsNot Nothing Then
             Return New ServerReplyContext
         End If
-        Using dp As New PupilProxy
-            Dim Reply As ServerModelListReplyContext(Of LKPupilModel) =
-                Await dp.PupilLookupByPupilIDAsync(ID, False)
+        Using dp As New ActivityLevelProxy
+            Dim Reply As ServerLKModelReplyContext(Of LKActivityLevelModel) =
+                Await dp.ActivityLevelLookupItemAsync(ID, False)
             If Reply.Success Then
-                LKViewModel = Reply.ModelList(0)
+                LKViewModel = New LKActivityLevelViewModel With {.LKActivityLevelModel = Reply.Model}
                 Await LoadLookups()
             End If
             Return Reply

@@ -92,12 +92,11 @@ Partial Public Class ActivityRateViewModel
     Public Overrides Async Function GetLookupItem() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' Only fetched when no lookup view model exists yet; otherwise an empty reply is returned.
         If LKViewModel Is Nothing
-            Using PupilProxy As New Tortenix.DataProxy.PupilProxy()
-                Dim ServerReplyContext As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.LKPupilModel) = Await PupilProxy.PupilLookupByPupilIDAsync(ID, False)
+            Using ActivityRateProxy As New Tortenix.DataProxy.ActivityRateProxy()
+                Dim ServerReplyContext As Tortenix.Models.ServerLKModelReplyContext(Of Tortenix.Models.LKActivityRateModel) = Await ActivityRateProxy.ActivityRateLookupItemAsync(ID, False)
                 If ServerReplyContext.Success Then
-                    ' A successful reply is expected to hold at least one item; element 0 becomes
-                    ' the lookup view model.
-                    LKViewModel = CType(ServerReplyContext.ModelList(0), ILKBaseViewModel)
+                    ' The returned activity rate lookup row becomes the lookup view model.
+                    LKViewModel = New LKActivityRateViewModel With {.LKActivityRateModel = ServerReplyContext.Model}
                     Dim tmp = Await LoadLookups()
                 End If
                 Return ServerReplyContext

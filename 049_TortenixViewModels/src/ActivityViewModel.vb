@@ -648,13 +648,13 @@ Public Class ActivityViewModel
     End Function
 
     Public Async Overrides Function GetLookupItem() As Task(Of ServerReplyContext)
-        Dim retContext As ServerModelListReplyContext(Of Tortenix.Models.LKPupilModel)
+        Dim retContext As ServerLKModelReplyContext(Of Tortenix.Models.LKActivityModel)
         ' An existing lookup entry is kept. Nothing is fetched and an empty reply is returned.
         If Not LKViewModel Is Nothing Then Return New ServerReplyContext
-        Using pupilProxy As New PupilProxy
-            retContext = Await pupilProxy.PupilLookupByPupilIDAsync(ID, False)
+        Using activityProxy As New ActivityProxy
+            retContext = Await activityProxy.ActivityLookupItemAsync(ID, False)
             If retContext.Success Then
-                LKViewModel = retContext.ModelList(0)
+                LKViewModel = New LKActivityViewModel With {.LKActivityModel = retContext.Model}
                 Await LoadLookups()
             End If
         End Using

@@ -500,27 +500,27 @@ Public Class AssessmentViewModel
     End Function
 
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
-        Dim _PupilProxy As PupilProxy
+        Dim _AssessmentProxy As AssessmentProxy
         ' A lookup row that is already present is kept, and an empty reply is returned without a
         ' server call.
         If LKViewModel Is Nothing Then
-            _PupilProxy = New PupilProxy            
+            _AssessmentProxy = New AssessmentProxy            
         Else
             Return New ServerReplyContext
         End If
 
         Try
             'No includes or joins required to display from here              
-            Dim ModelListReplyContext = Await _PupilProxy.PupilLookupByPupilIDAsync(ID, False)
+            Dim ModelListReplyContext = Await _AssessmentProxy.AssessmentLookupItemAsync(ID, False)
             If ModelListReplyContext.Success Then                
-                ' Only the first entry of the returned list is used.
-                LKViewModel = ModelListReplyContext.ModelList.Item(0)
+                ' The returned assessment lookup row is used.
+                LKViewModel = New LKAssessmentViewModel With {.LKAssessmentModel = ModelListReplyContext.Model}
                 Await LoadLookups()
             End If
             Return ModelListReplyContext
         Finally            
             ' The proxy is disposed even when the lookup call throws.
-            If _PupilProxy IsNot Nothing Then _PupilProxy.Dispose()            
+            If _AssessmentProxy IsNot Nothing Then _AssessmentProxy.Dispose()            
         End Try      
     End Function
     

@@ -269,14 +269,14 @@ Public Class BursaryViewModel
 
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
         If LKViewModel Is Nothing Then
-            Dim prx As New DataProxy.PupilProxy
+            Dim prx As New DataProxy.BursaryProxy
             Try
-                Dim LKPupilReply As ServerModelListReplyContext(Of LKPupilModel) = Await prx.PupilLookupByPupilIDAsync(ID, False)
-                If LKPupilReply.Success Then
-                    LKViewModel = LKPupilReply.ModelList(0)
+                Dim LKBursaryReply As ServerLKModelReplyContext(Of LKBursaryModel) = Await prx.BursaryLookupItemAsync(ID, False)
+                If LKBursaryReply.Success Then
+                    LKViewModel = New LKBursaryViewModel With {.LKBursaryModel = LKBursaryReply.Model}
                     Await LoadLookups()
                 End If
-                Return LKPupilReply
+                Return LKBursaryReply
             Finally
                 ' The proxy is disposed even when the lookup call throws.
                 If prx IsNot Nothing Then prx.Dispose()

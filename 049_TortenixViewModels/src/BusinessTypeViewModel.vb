@@ -329,13 +329,13 @@ Public Class BusinessTypeViewModel
     End Function
 
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
-        ' Only fetches when no lookup view model is held yet; the first entry of the returned list
+        ' Only fetches when no lookup view model is held yet; the returned business type lookup row
         ' is used.
         If LKViewModel Is Nothing Then
-            Using lkProxy = New PupilProxy
-                Dim lkViewModelReply As ServerModelListReplyContext(Of LKPupilModel) = Await lkProxy.PupilLookupByPupilIDAsync(ID, False)
+            Using lkProxy = New BusinessTypeProxy
+                Dim lkViewModelReply As ServerLKModelReplyContext(Of LKBusinessTypeModel) = Await lkProxy.BusinessTypeLookupItemAsync(ID, False)
                 If lkViewModelReply.Success Then
-                    LKViewModel = lkViewModelReply.ModelList(0)
+                    LKViewModel = New LKBusinessTypeViewModel With {.LKBusinessTypeModel = lkViewModelReply.Model}
                     Await Me.LoadLookups()
                 End If
                 Return lkViewModelReply

@@ -320,10 +320,10 @@ Public Class CampaignViewModel
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
         ' The lookup is fetched only once; later calls return an empty reply.
         If LKViewModel IsNot Nothing Then Return New ServerReplyContext
-        Using proxy As New DataProxy.PupilProxy
-            Dim lkModelReply As ServerModelListReplyContext(Of LKPupilModel) = Await proxy.PupilLookupByPupilIDAsync(ID, False)
+        Using proxy As New DataProxy.CampaignProxy
+            Dim lkModelReply As ServerLKModelReplyContext(Of LKCampaignModel) = Await proxy.CampaignLookupItemAsync(ID, False)
             If lkModelReply.Success Then
-                LKViewModel = lkModelReply.ModelList(0)
+                LKViewModel = New LKCampaignViewModel With {.LKCampaignModel = lkModelReply.Model}
                 Await LoadLookups()
 
             End If

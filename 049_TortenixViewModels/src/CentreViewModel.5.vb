@@ -77,12 +77,12 @@ Partial Public Class CentreViewModel
         'Get the Lookup Record
         If Me.LKViewModel IsNot Nothing Then Return New Tortenix.Xperios.Core.ServerReplyContext
 
-        Dim L_RC As Tortenix.Xperios.Core.ServerModelListReplyContext(Of LKPupilModel)
-        Using L_Proxy As New PupilProxy
-            L_RC = Await L_Proxy.PupilLookupByPupilIDAsync(Me.ID, False)
+        Dim L_RC As Tortenix.Models.ServerLKModelReplyContext(Of LKCentreModel)
+        Using L_Proxy As New CentreProxy
+            L_RC = Await L_Proxy.CentreLookupItemAsync(Me.ID, False)
 
             If L_RC.Success Then
-                Me.LKViewModel = L_RC.ModelList(0)
+                Me.LKViewModel = New LKCentreViewModel With {.LKCentreModel = L_RC.Model}
                 Await LoadLookups()
             End If
 

@@ -905,16 +905,16 @@ Public Class ConsentQuestionViewModel
 
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
 
-        Dim ctx As ServerModelListReplyContext(Of LKPupilModel)
+        Dim ctx As ServerLKModelReplyContext(Of LKConsentQuestionModel)
         ' A fetch happens only when no lookup row is held. Otherwise an empty reply is
         ' returned and nothing is loaded.
         If Me.LKViewModel Is Nothing Then
-            Using proxy As New PupilProxy
-                ctx = Await proxy.PupilLookupByPupilIDAsync(Me.ID, False)
+            Using proxy As New ConsentQuestionProxy
+                ctx = Await proxy.ConsentQuestionLookupItemAsync(Me.ID, False)
 
                 If ctx.Success Then
                     ' Reset the ViewModel's LK Model
-                    Me.LKViewModel = ctx.ModelList(0)
+                    Me.LKViewModel = New LKConsentQuestionViewModel With {.LKConsentQuestionModel = ctx.Model}
                     Await Me.LoadLookups
                 End If
 

@@ -520,11 +520,11 @@ Public Class ContactTagViewModel
         '------------------------------------------------------------
         If LKViewModel IsNot Nothing Then Return New ServerReplyContext
 
-        Dim ContactTagProxy As New PupilProxy
+        Dim ContactTagProxy As New ContactTagProxy
         Try
-            Dim SMLRC As ServerModelListReplyContext(Of LKPupilModel) = Await ContactTagProxy.PupilLookupByPupilIDAsync(ID, False)
+            Dim SMLRC As ServerLKModelReplyContext(Of LKContactTagModel) = Await ContactTagProxy.ContactTagLookupItemAsync(ID, False)
             If SMLRC.Success Then
-                LKViewModel = CType(SMLRC.ModelList(0), ILKBaseViewModel)
+                LKViewModel = New LKContactTagViewModel With {.LKContactTagModel = SMLRC.Model}
                 Await LoadLookups()
             End If
             Return SMLRC

@@ -170,10 +170,10 @@ Partial Public Class ContactViewModel
   Public Overrides Async Function GetLookupItem() As System.Threading.Tasks.Task(Of ServerReplyContext)
     ' The lookup entry is fetched only once; later calls return an empty reply.
     If LKViewModel Is Nothing Then
-      Using PDPP As New PupilProxy
-        Dim PSRL As ServerModelListReplyContext(Of Models.LKPupilModel) = Await PDPP.PupilLookupByPupilIDAsync(ID, False)
+      Using PDPP As New ContactProxy
+        Dim PSRL As ServerLKModelReplyContext(Of Models.LKContactModel) = Await PDPP.ContactLookupItemAsync(ID, False)
         If PSRL.Success Then
-          LKViewModel = PSRL.ModelList(0)
+          LKViewModel = New LKContactViewModel With {.LKContactModel = PSRL.Model}
           Await LoadLookups()
         End If
         Return PSRL

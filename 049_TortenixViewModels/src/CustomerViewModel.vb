@@ -1622,10 +1622,10 @@ Public Class CustomerViewModel
         ' Cannot combine with GetItem above because of need to allow Business to modify the LK?
         If Me.LKViewModel Is Nothing Then
 
-            Using PprOxy As New PupilProxy
-                Dim DLMrtn As ServerModelListReplyContext(Of Models.LKPupilModel) = Await PprOxy.PupilLookupByPupilIDAsync(Me.ID, False)
+            Using PprOxy As New CustomerProxy
+                Dim DLMrtn As ServerLKModelReplyContext(Of Models.LKCustomerModel) = Await PprOxy.CustomerLookupItemAsync(Me.ID, False)
                 If DLMrtn.Success Then
-                    Me.LKViewModel = DLMrtn.ModelList.Item(0)
+                    Me.LKViewModel = New LKCustomerViewModel With {.LKCustomerModel = DLMrtn.Model}
                     Await Me.LoadLookups()
                 End If
                 Return DLMrtn

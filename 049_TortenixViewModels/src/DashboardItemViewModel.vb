@@ -882,11 +882,11 @@ Public Class DashboardItemViewModel
     Public Overrides Async Function GetLookupItem() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         If LKViewModel Is Nothing Then
             'Get Record
-            Using proxy As New Tortenix.DataProxy.PupilProxy
+            Using proxy As New Tortenix.DataProxy.DashboardItemProxy
 
-                Dim rc As ServerModelListReplyContext(Of Tortenix.Models.LKPupilModel) = Await proxy.PupilLookupByPupilIDAsync(Me.ID, False)
+                Dim rc As Tortenix.Models.ServerLKModelReplyContext(Of Tortenix.Models.LKDashboardItemModel) = Await proxy.DashboardItemLookupItemAsync(Me.ID, False)
                 If rc.Success Then
-                    LKViewModel = rc.ModelList(0)
+                    LKViewModel = New LKDashboardItemViewModel With {.LKDashboardItemModel = rc.Model}
                     Await LoadLookups()
                 End If
 

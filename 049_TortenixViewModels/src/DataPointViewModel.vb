@@ -616,10 +616,10 @@ Public Class DataPointViewModel
   Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
     '** Get Item for Lookup
     If LKViewModel Is Nothing Then
-      Using objPupilProxy = New PupilProxy
-        Dim ReturnContext = Await objPupilProxy.PupilLookupByPupilIDAsync(ID, False)
+      Using objDataPointProxy = New DataPointProxy
+        Dim ReturnContext = Await objDataPointProxy.DataPointLookupItemAsync(ID, False)
         If ReturnContext.Success Then
-          LKViewModel = ReturnContext.ModelList(0)
+          LKViewModel = New LKDataPointViewModel With {.LKDataPointModel = ReturnContext.Model}
           Await LoadLookups()
         End If
         Return ReturnContext

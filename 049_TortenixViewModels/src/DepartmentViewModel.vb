@@ -442,11 +442,11 @@ Public Class DepartmentViewModel
 	Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
 
 		If LKViewModel Is Nothing
-			Using pupilProxy As New PupilProxy()
-				Dim replyLK As ServerModelListReplyContext(Of LKPupilModel) = Await pupilProxy.PupilLookupByPupilIDAsync(ID, False)
+			Using departmentProxy As New DepartmentProxy()
+				Dim replyLK As ServerLKModelReplyContext(Of LKDepartmentModel) = Await departmentProxy.DepartmentLookupItemAsync(ID, False)
 
 				If replyLK.Success 
-					LKViewModel = replyLK.ModelList(0)
+					LKViewModel = New LKDepartmentViewModel With {.LKDepartmentModel = replyLK.Model}
 					Await LoadLookups()
 				End If
 

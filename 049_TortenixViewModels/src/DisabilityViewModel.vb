@@ -353,10 +353,10 @@ Public Class DisabilityViewModel
 
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
         If Not Me.LKViewModel Is Nothing Then Return New ServerReplyContext()
-        Using ClassProxy As New PupilProxy
-            Dim GetResultList = Await ClassProxy.PupilLookupByPupilIDAsync(Me.ID, False)
+        Using ClassProxy As New DisabilityProxy
+            Dim GetResultList = Await ClassProxy.DisabilityLookupItemAsync(Me.ID, False)
             If GetResultList.Success Then
-                Me.LKViewModel = GetResultList.ModelList(0)
+                Me.LKViewModel = New LKDisabilityViewModel With {.LKDisabilityModel = GetResultList.Model}
                 Await Me.LoadLookups()
             End If
             Return CType(GetResultList, ServerReplyContext)

@@ -87,10 +87,10 @@ Partial Public Class DiscountCodeViewModel
     Public Overrides Async Function GetLookupItem() As System.Threading.Tasks.Task(Of ServerReplyContext)
 
         If LKViewModel Is Nothing Then
-            Using proxy As New Tortenix.DataProxy.PupilProxy
-                Dim reply = Await proxy.PupilLookupByPupilIDAsync(Me.ID, False)
+            Using proxy As New Tortenix.DataProxy.DiscountCodeProxy
+                Dim reply = Await proxy.DiscountCodeLookupItemAsync(Me.ID, False)
                 If reply.Success Then
-                    Me.LKViewModel = reply.ModelList(0)
+                    Me.LKViewModel = New LKDiscountCodeViewModel With {.LKDiscountCodeModel = reply.Model}
                     Await LoadLookups()
                 End If
                 Return reply

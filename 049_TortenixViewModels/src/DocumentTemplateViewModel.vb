@@ -603,12 +603,12 @@ Public Class DocumentTemplateViewModel
 
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
         If Me.LKViewModel Is Nothing Then
-            Using DataProxy As New PupilProxy
+            Using DataProxy As New DocumentTemplateProxy
 
-                Dim results As ServerModelListReplyContext(Of LKPupilModel) = Await DataProxy.PupilLookupByPupilIDAsync(Me.ID, False)
+                Dim results As ServerLKModelReplyContext(Of LKDocumentTemplateModel) = Await DataProxy.DocumentTemplateLookupItemAsync(Me.ID, False)
 
                 If results.Success Then
-                    Me.LKViewModel = results.ModelList(0)
+                    Me.LKViewModel = New LKDocumentTemplateViewModel With {.LKDocumentTemplateModel = results.Model}
 
                     Await LoadLookups()
                 End If

@@ -94,12 +94,12 @@ Partial Public Class EventViewModel
 
 
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
-        Dim ModelContext As ServerModelListReplyContext(Of LKPupilModel)
+        Dim ModelContext As ServerLKModelReplyContext(Of LKEventModel)
         If LKViewModel Is Nothing Then
-            Using Proxy = New DataProxy.PupilProxy
-                ModelContext = Await Proxy.PupilLookupByPupilIDAsync(ID, False)
+            Using Proxy = New DataProxy.EventProxy
+                ModelContext = Await Proxy.EventLookupItemAsync(ID, False)
                 If ModelContext.Success Then
-                    LKViewModel = ModelContext.ModelList(0)
+                    LKViewModel = New LKEventViewModel With {.LKEventModel = ModelContext.Model}
                     Await LoadLookups()
                 End If
                 Return ModelContext

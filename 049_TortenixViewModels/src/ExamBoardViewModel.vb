@@ -434,10 +434,10 @@ Public Class ExamBoardViewModel
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
         ' A lookup is fetched only when none is set yet. Otherwise an empty reply is returned.
         If LKViewModel Is Nothing Then
-            Using PupilProxy As New PupilProxy
-                Dim LKExamBoardList = Await PupilProxy.PupilLookupByPupilIDAsync(ID, False)
+            Using ExamBoardProxy As New ExamBoardProxy
+                Dim LKExamBoardList = Await ExamBoardProxy.ExamBoardLookupItemAsync(ID, False)
                 If LKExamBoardList.Success Then
-                    LKViewModel = LKExamBoardList.ModelList(0)
+                    LKViewModel = New LKExamBoardViewModel With {.LKExamBoardModel = LKExamBoardList.Model}
                     Await LoadLookups()
                 End If
                 Return LKExamBoardList

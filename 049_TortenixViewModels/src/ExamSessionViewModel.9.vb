@@ -71,10 +71,10 @@ Partial Public Class ExamSessionViewModel
     Public Overrides Async Function GetLookupItem() As System.Threading.Tasks.Task(Of ServerReplyContext)
         'Set the LK View Model
         If LKViewModel Is Nothing Then
-            Using proxy As New PupilProxy
-                Dim lkRslt = Await proxy.PupilLookupByPupilIDAsync(ID, False)
+            Using proxy As New ExamSessionProxy
+                Dim lkRslt = Await proxy.ExamSessionLookupItemAsync(ID, False)
                 If lkRslt.Success Then
-                    LKViewModel = lkRslt.ModelList(0)
+                    LKViewModel = New LKExamSessionViewModel With {.LKExamSessionModel = lkRslt.Model}
                     Await LoadLookups()
                 End If
                 ' On failure LKViewModel stays Nothing, so a later call tries the lookup again.

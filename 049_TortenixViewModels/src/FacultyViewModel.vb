@@ -351,16 +351,16 @@ Public Class FacultyViewModel
     ''' Gets corresponding LK item for this Faculty model.
     ''' </summary> 
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
-        Dim returnvalue As ServerModelListReplyContext(Of LKPupilModel)
+        Dim returnvalue As ServerLKModelReplyContext(Of LKFacultyModel)
         ' A lookup row that is already attached is kept, and no request is made.
         If LKViewModel IsNot Nothing Then
             Return New ServerReplyContext
         End If
-        Using proxy = New PupilProxy
-            returnvalue = Await proxy.PupilLookupByPupilIDAsync(ID, False)
+        Using proxy = New FacultyProxy
+            returnvalue = Await proxy.FacultyLookupItemAsync(ID, False)
             If returnvalue.Success Then
-                ' Only the first row of the returned list is used.
-                LKViewModel = returnvalue.ModelList(0)
+                ' The returned faculty lookup row is used.
+                LKViewModel = New LKFacultyViewModel With {.LKFacultyModel = returnvalue.Model}
                 Await LoadLookups()
             End If
             Return returnvalue

@@ -399,13 +399,13 @@ Public Class GenreViewModel
         If LKViewModel IsNot Nothing Then Return New ServerReplyContext
 
         ' get the LOOKUP data
-        Dim lkReply As ServerModelListReplyContext(Of LKPupilModel)
+        Dim lkReply As ServerLKModelReplyContext(Of LKGenreModel)
 
-        Using Proxy As New PupilProxy
-            lkReply = Await Proxy.PupilLookupByPupilIDAsync(Me.ID, False)
+        Using Proxy As New GenreProxy
+            lkReply = Await Proxy.GenreLookupItemAsync(Me.ID, False)
 
             If lkReply.Success Then
-                LKViewModel = lkReply.ModelList(0)
+                LKViewModel = New LKGenreViewModel With {.LKGenreModel = lkReply.Model}
                 Await LoadLookups()
             End If
 

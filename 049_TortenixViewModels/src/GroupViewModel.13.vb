@@ -23,16 +23,14 @@ Partial Public Class GroupViewModel
             Return New Tortenix.Xperios.Core.ServerReplyContext
         End If
 
-        Using PupilProxy As New PupilProxy
-            Dim LKGroupViewModelCollectionReplyContext As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.LKPupilModel)
+        Using GroupProxy As New GroupProxy
+            Dim LKGroupViewModelCollectionReplyContext As Tortenix.Models.ServerLKModelReplyContext(Of Models.LKGroupModel)
 
-            ' The lookup is keyed on Me.ID and goes through the pupil proxy.
-            LKGroupViewModelCollectionReplyContext = Await PupilProxy.PupilLookupByPupilIDAsync(Me.ID, False)
+            ' The lookup is keyed on Me.ID and goes through the group proxy.
+            LKGroupViewModelCollectionReplyContext = Await GroupProxy.GroupLookupItemAsync(Me.ID, False)
 
             If LKGroupViewModelCollectionReplyContext.Success Then
-                ' A successful reply must carry at least one item, because only the first
-                ' entry is taken and an empty list would throw here.
-                Me.LKViewModel = LKGroupViewModelCollectionReplyContext.ModelList(0)
+                Me.LKViewModel = New LKGroupViewModel With {.LKGroupModel = LKGroupViewModelCollectionReplyContext.Model}
                 ' Lookups load only after LKViewModel is set, so they can read from it.
                 Await LoadLookups()
             End If

@@ -298,10 +298,10 @@ Partial Public Class InterestSourceViewModel
 	Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
 		' An existing lookup row means nothing needs fetching.
 		If LKViewModel IsNot Nothing Then Return New ServerReplyContext
-        Using pupilProxy As New PupilProxy
-            Dim result As ServerModelListReplyContext(Of LKPupilModel) = Await pupilProxy.PupilLookupByPupilIDAsync(ID, False)
+        Using interestSourceProxy As New InterestSourceProxy
+            Dim result As ServerLKModelReplyContext(Of LKInterestSourceModel) = Await interestSourceProxy.InterestSourceLookupItemAsync(ID, False)
             If result.Success Then
-                LKViewModel = result.ModelList(0)
+                LKViewModel = New LKInterestSourceViewModel With {.LKInterestSourceModel = result.Model}
                 Await LoadLookups()
             End If
             Return result

@@ -91,11 +91,11 @@ Inherits RecordCardBaseViewModel(Of IssueAreaModel)
             Return New ServerReplyContext
         End If
 
-        ' Initialize a LKPupilViewModel. All fields that can be populated by this parental Viewmodel will be. 
-        Using proxy As New PupilProxy()
-            Dim r As ServerModelListReplyContext(Of LKPupilModel) = Await proxy.PupilLookupByPupilIDAsync(Me.ID, False)
+        ' Initialize a LKIssueAreaViewModel. All fields that can be populated by this parental Viewmodel will be. 
+        Using proxy As New IssueAreaProxy()
+            Dim r As ServerLKModelReplyContext(Of LKIssueAreaModel) = Await proxy.IssueAreaLookupItemAsync(Me.ID, False)
             If r.Success Then
-                Me.LKViewModel = CType(r.ModelList(0), ILKBaseViewModel)
+                Me.LKViewModel = New LKIssueAreaViewModel With {.LKIssueAreaModel = r.Model}
                 Await LoadLookups()
             End If
 

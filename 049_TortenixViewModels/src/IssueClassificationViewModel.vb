@@ -247,10 +247,10 @@ Public Class IssueClassificationViewModel
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
         ' A lookup that is already loaded is not fetched again.
         If LKViewModel IsNot Nothing Then Return New ServerReplyContext
-        Using AccessProxy As New PupilProxy
-            Dim ParentReply = Await AccessProxy.PupilLookupByPupilIDAsync(ID, False)
+        Using AccessProxy As New IssueClassificationProxy
+            Dim ParentReply = Await AccessProxy.IssueClassificationLookupItemAsync(ID, False)
             If Not ParentReply.Success Then Return ParentReply
-            LKViewModel = ParentReply.ModelList(0)
+            LKViewModel = New LKIssueClassificationViewModel With {.LKIssueClassificationModel = ParentReply.Model}
             Await LoadLookups()
             Return ParentReply
         End Using

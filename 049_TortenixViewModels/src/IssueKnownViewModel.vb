@@ -864,18 +864,18 @@ Public Class IssueKnownViewModel
   Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
     ' A lookup is loaded only when none is present yet. Otherwise an empty reply is returned.
     If LKViewModel Is Nothing Then
-      Dim ReplyContext As ServerModelListReplyContext(Of LKPupilModel)
-      Dim PupilProxy As New DataProxy.PupilProxy
+      Dim ReplyContext As ServerLKModelReplyContext(Of LKIssueKnownModel)
+      Dim IssueKnownProxy As New DataProxy.IssueKnownProxy
       Try
-        ReplyContext = Await PupilProxy.PupilLookupByPupilIDAsync(ID, False)
+        ReplyContext = Await IssueKnownProxy.IssueKnownLookupItemAsync(ID, False)
         If ReplyContext.Success Then
-          LKViewModel = ReplyContext.ModelList(0)
+          LKViewModel = New LKIssueKnownViewModel With {.LKIssueKnownModel = ReplyContext.Model}
           Await LoadLookups()
         End If
         Return ReplyContext
       Finally
-        If PupilProxy IsNot Nothing Then
-          CType(PupilProxy, IDisposable).Dispose()
+        If IssueKnownProxy IsNot Nothing Then
+          CType(IssueKnownProxy, IDisposable).Dispose()
         End If
       End Try
     Else

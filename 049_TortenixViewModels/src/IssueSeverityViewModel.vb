@@ -402,10 +402,10 @@ Public Class IssueSeverityViewModel
 
   Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
     If LKViewModel Is Nothing Then
-      Using Proxy As New PupilProxy
-        Dim Reply As ServerModelListReplyContext(Of LKPupilModel) = Await Proxy.PupilLookupByPupilIDAsync(ID, False)
+      Using Proxy As New IssueSeverityProxy
+        Dim Reply As ServerLKModelReplyContext(Of LKIssueSeverityModel) = Await Proxy.IssueSeverityLookupItemAsync(ID, False)
         If Reply.Success Then
-          LKViewModel = CType(Reply.ModelList(0), ILKBaseViewModel)
+          LKViewModel = New LKIssueSeverityViewModel With {.LKIssueSeverityModel = Reply.Model}
           Await LoadLookups()
         End If
         Return Reply

@@ -380,14 +380,14 @@ Public Class JobRoleViewModel
         ' returned.
         If LKViewModel Is Nothing Then
 
-            Using _PupilProxy As New Tortenix.DataProxy.PupilProxy()
-                Dim PupilLookupResult = Await _PupilProxy.PupilLookupByPupilIDAsync(Me.ID, False)
+            Using _JobRoleProxy As New Tortenix.DataProxy.JobRoleProxy()
+                Dim JobRoleLookupResult = Await _JobRoleProxy.JobRoleLookupItemAsync(Me.ID, False)
                 'If sucessful then continue, otherwise throw error
-                If PupilLookupResult.Success Then
-                    LKViewModel = PupilLookupResult.ModelList(0)
+                If JobRoleLookupResult.Success Then
+                    LKViewModel = New LKJobRoleViewModel With {.LKJobRoleModel = JobRoleLookupResult.Model}
                     Dim bResult As Boolean = Await Me.LoadLookups()
                 End If
-                Return PupilLookupResult
+                Return JobRoleLookupResult
             End Using
         End If
         Return New ServerReplyContext

@@ -384,11 +384,11 @@ Public Class LanguageViewModel
         ' The lookup row is fetched only once. Once LKViewModel is set, an empty reply is
         ' returned.
         If LKViewModel Is Nothing Then
-            Using mpur As New PupilProxy
-                Dim mReply As ServerModelListReplyContext(Of LKPupilModel) = Await mpur.PupilLookupByPupilIDAsync(ID, False)
+            Using mpur As New LanguageProxy
+                Dim mReply As ServerLKModelReplyContext(Of LKLanguageModel) = Await mpur.LanguageLookupItemAsync(ID, False)
 
                 If mReply.Success Then
-                    LKViewModel = mReply.ModelList(0)
+                    LKViewModel = New LKLanguageViewModel With {.LKLanguageModel = mReply.Model}
                     Await LoadLookups()
                 End If
 

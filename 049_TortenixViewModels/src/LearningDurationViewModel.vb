@@ -157,14 +157,14 @@ Partial Public Class LearningDurationViewModel
             Return New ServerReplyContext 'Already loaded
         End If
 
-        Using proxy As New PupilProxy
+        Using proxy As New LearningDurationProxy
 
-            Dim rc = Await proxy.PupilLookupByPupilIDAsync(ID, False)
+            Dim rc = Await proxy.LearningDurationLookupItemAsync(ID, False)
 
             If rc.Success Then
 
-                ' Only the first entry of the returned list is used.
-                LKViewModel = rc.ModelList(0) 'Note that the LKModelList contains information such as display name
+                ' The returned learning duration lookup row is used.
+                LKViewModel = New LKLearningDurationViewModel With {.LKLearningDurationModel = rc.Model} 'Note that the LKModelList contains information such as display name
 
                 Await LoadLookups()
 

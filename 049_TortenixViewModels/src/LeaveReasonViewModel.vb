@@ -342,13 +342,13 @@ End Function
 ''' </summary>
 Public Overrides Async Function GetLookupItem() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
-  ' The lookup is fetched only when none is set; otherwise an empty reply is returned. The first
-  ' item of the returned list becomes the lookup row.
+  ' The lookup is fetched only when none is set; otherwise an empty reply is returned. The returned
+  ' leave reason lookup row becomes the lookup row.
   If LKViewModel Is Nothing Then
-    Using PupilProxy As New DataProxy.PupilProxy()
-      Dim ctx = Await PupilProxy.PupilLookupByPupilIDAsync(ID,False)
+    Using LeaveReasonProxy As New DataProxy.LeaveReasonProxy()
+      Dim ctx = Await LeaveReasonProxy.LeaveReasonLookupItemAsync(ID,False)
       If ctx.Success Then
-        LKViewModel = ctx.ModelList(0)
+        LKViewModel = New LKLeaveReasonViewModel With {.LKLeaveReasonModel = ctx.Model}
         Await LoadLookups()
       End If
       Return ctx

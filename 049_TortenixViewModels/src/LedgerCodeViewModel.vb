@@ -423,10 +423,10 @@ Public Class LedgerCodeViewModel
 
 	Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
 		If LKViewModel Is Nothing Then
-			Using DP As New PupilProxy
-				Dim Reply As ServerModelListReplyContext(Of LKPupilModel) = Await DP.PupilLookupByPupilIDAsync(ID, False)
+			Using DP As New LedgerCodeProxy
+				Dim Reply As ServerLKModelReplyContext(Of LKLedgerCodeModel) = Await DP.LedgerCodeLookupItemAsync(ID, False)
 				If Reply.Success Then
-					LKViewModel = Reply.ModelList(0)
+					LKViewModel = New LKLedgerCodeViewModel With {.LKLedgerCodeModel = Reply.Model}
 					Dim LookupSaved As Boolean = Await LoadLookups()
 				End If
 				Return Reply

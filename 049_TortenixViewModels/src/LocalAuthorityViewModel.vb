@@ -324,10 +324,10 @@ Public Class LocalAuthorityViewModel
   Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
     If LKViewModel Is Nothing Then
       ''No lookup item exists
-      Using PupilProxy As New DataProxy.PupilProxy()
-        Dim retlist = Await PupilProxy.PupilLookupByPupilIDAsync(ID, False)
+      Using LocalAuthorityProxy As New DataProxy.LocalAuthorityProxy()
+        Dim retlist = Await LocalAuthorityProxy.LocalAuthorityLookupItemAsync(ID, False)
         If retlist.Success Then
-          LKViewModel = retlist.ModelList(0)
+          LKViewModel = New LKLocalAuthorityViewModel With {.LKLocalAuthorityModel = retlist.Model}
           Await LoadLookups()
         End If
         Return retlist

@@ -399,10 +399,10 @@ Public Class MarketingListViewModel
 
   Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
     If IsNothing(LKViewModel) Then
-      Using _ItemProxy As New Tortenix.DataProxy.PupilProxy
-        Dim _reply As ServerModelListReplyContext(Of LKPupilModel) = Await _ItemProxy.PupilLookupByPupilIDAsync(ID, False)
+      Using _ItemProxy As New Tortenix.DataProxy.MarketingListProxy
+        Dim _reply As ServerLKModelReplyContext(Of LKMarketingListModel) = Await _ItemProxy.MarketingListLookupItemAsync(ID, False)
         If _reply.Success Then
-          LKViewModel = CType(_reply.ModelList(0), ILKBaseViewModel)
+          LKViewModel = New LKMarketingListViewModel With {.LKMarketingListModel = _reply.Model}
           Await LoadLookups()
         End If
         Return _reply

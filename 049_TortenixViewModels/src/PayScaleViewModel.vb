@@ -483,10 +483,10 @@ Public Class PayScaleViewModel
         ' A lookup is fetched only when none is attached yet. Otherwise an empty reply is
         ' returned.
         If LKViewModel Is Nothing Then
-            Using PupilPayScaleProxy As New PupilProxy
-                Dim replyctx = Await PupilPayScaleProxy.PupilLookupByPupilIDAsync(ID, False)
+            Using PayScalePayScaleProxy As New PayScaleProxy
+                Dim replyctx = Await PayScalePayScaleProxy.PayScaleLookupItemAsync(ID, False)
                 If replyctx.Success Then
-                    LKViewModel = replyctx.ModelList(0)
+                    LKViewModel = New LKPayScaleViewModel With {.LKPayScaleModel = replyctx.Model}
                     Dim lup = Await LoadLookups()
 
                 End If

@@ -502,12 +502,12 @@ Public Class PersonaViewModel
 
         ' An existing lookup view model is kept, and only a missing one is fetched.
         If LKViewModel Is Nothing Then
-            Using LKProxy As New PupilProxy()
-                Dim LKreply = Await LKProxy.PupilLookupByPupilIDAsync(ID)
+            Using LKProxy As New PersonaProxy()
+                Dim LKreply = Await LKProxy.PersonaLookupItemAsync(ID)
                 ' initiate the update of the parent records linked table record so it doesnt have to go to the database
                 If LKreply.Success Then
-                    ' The first entry of the returned list becomes the lookup view model.
-                    LKViewModel = LKreply.ModelList(0)
+                    ' The returned persona lookup row becomes the lookup view model.
+                    LKViewModel = New LKPersonaViewModel With {.LKPersonaModel = LKreply.Model}
                     Await LoadLookups()
                 End If
                 Return LKreply

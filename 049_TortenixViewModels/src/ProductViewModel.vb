@@ -276,10 +276,10 @@ Public Class ProductViewModel
 
   Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
     If LKViewModel Is Nothing Then
-      Using ServerProxy As New PupilProxy
-        Dim result As ServerModelListReplyContext(Of LKPupilModel) = Await ServerProxy.PupilLookupByPupilIDAsync(ID, False)
+      Using ServerProxy As New ProductProxy
+        Dim result As ServerLKModelReplyContext(Of LKProductModel) = Await ServerProxy.ProductLookupItemAsync(ID, False)
         If result.Success Then
-          LKViewModel = result.ModelList(0)
+          LKViewModel = New LKProductViewModel With {.LKProductModel = result.Model}
 
           'LOAD ALL THE LOOKUP COLLECTIONS HERE
           Await LoadLookups()

@@ -2123,12 +2123,12 @@ Public Class ProspectusViewModel
       ' The server is called only while no lookup row is set. Otherwise an empty reply is
       ' returned.
       If LKViewModel Is Nothing Then
-         Using P As New PupilProxy
-            Dim LKReplyContext As ServerModelListReplyContext(Of Tortenix.Models.LKPupilModel)
-            LKReplyContext = Await P.PupilLookupByPupilIDAsync(ID, False)
+         Using P As New ProspectusProxy
+            Dim LKReplyContext As ServerLKModelReplyContext(Of Tortenix.Models.LKProspectusModel)
+            LKReplyContext = Await P.ProspectusLookupItemAsync(ID, False)
 
             If LKReplyContext.Success Then
-               LKViewModel = LKReplyContext.ModelList(0)
+               LKViewModel = New LKProspectusViewModel With {.LKProspectusModel = LKReplyContext.Model}
                Await LoadLookups()
             End If
             Return LKReplyContext

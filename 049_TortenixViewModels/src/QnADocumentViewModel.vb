@@ -835,13 +835,13 @@ Public Class QnADocumentViewModel
     ' Queries only when no lookup row is attached yet; otherwise an empty reply is returned.
     If LKViewModel Is Nothing Then
 
-      Using PupilProxy As New PupilProxy
-        Dim LKPupilServerModelListReplyContext As ServerModelListReplyContext(Of LKPupilModel) = Await PupilProxy.PupilLookupByPupilIDAsync(ID, False)
-        If LKPupilServerModelListReplyContext.Success Then
-          LKViewModel = LKPupilServerModelListReplyContext.ModelList(0)
+      Using QnADocumentProxy As New QnADocumentProxy
+        Dim LKQnADocumentServerModelListReplyContext As ServerLKModelReplyContext(Of LKQnADocumentModel) = Await QnADocumentProxy.QnADocumentLookupItemAsync(ID, False)
+        If LKQnADocumentServerModelListReplyContext.Success Then
+          LKViewModel = New LKQnADocumentViewModel With {.LKQnADocumentModel = LKQnADocumentServerModelListReplyContext.Model}
           Await LoadLookups()
         End If
-        Return LKPupilServerModelListReplyContext
+        Return LKQnADocumentServerModelListReplyContext
       End Using
 
     End If

@@ -628,10 +628,10 @@ Public Class QueryViewModel
   Public Overrides Async Function GetLookupItem() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
     If LKViewModel Is Nothing Then
-      Using PupilProxy = New PupilProxy
-        Dim ModelListReply = Await PupilProxy.PupilLookupByPupilIDAsync(Me.ID, False)
+      Using QueryProxy = New QueryProxy
+        Dim ModelListReply = Await QueryProxy.QueryLookupItemAsync(Me.ID, False)
         If ModelListReply.Success Then
-          LKViewModel = ModelListReply.ModelList(0)
+          LKViewModel = New LKQueryViewModel With {.LKQueryModel = ModelListReply.Model}
           'Set the Values on the record card from the LK Values
           Await LoadLookups()
         End If

@@ -672,13 +672,13 @@ Public Class RegisterKeyViewModel
 
       ' Load this items LKItem
 
-      Using proxy As New PupilProxy
-          Dim lkResult As ServerModelListReplyContext(Of LKPupilModel)
+      Using proxy As New RegisterKeyProxy
+          Dim lkResult As ServerLKModelReplyContext(Of LKRegisterKeyModel)
 
-          lkResult = Await proxy.PupilLookupByPupilIDAsync(Me.ID, False)
+          lkResult = Await proxy.RegisterKeyLookupItemAsync(Me.ID, False)
           If lkResult.Success Then
               ' Set lookup details
-              LKViewModel = lkResult.ModelList(0)
+              LKViewModel = New LKRegisterKeyViewModel With {.LKRegisterKeyModel = lkResult.Model}
               Await LoadLookups()
           End If
           Return lkResult

@@ -440,13 +440,13 @@ Public Class RelationshipTypeViewModel
     End Function
     'Get Lookup Item ------------------------------------------------------------------------------------------------------
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
-        ' Returns at once when a lookup view model is already set. Only the first element of the
-        ' returned list is used.
+        ' Returns at once when a lookup view model is already set. The returned relationship type
+        ' lookup row is used.
         If LKViewModel Is Nothing = False Then Return New ServerReplyContext()
-        Using pProxy As New PupilProxy()
-            Dim pDR As ServerModelListReplyContext(Of LKPupilModel) = Await pProxy.PupilLookupByPupilIDAsync(ID, False)
+        Using pProxy As New RelationshipTypeProxy()
+            Dim pDR As ServerLKModelReplyContext(Of LKRelationshipTypeModel) = Await pProxy.RelationshipTypeLookupItemAsync(ID, False)
             If pDR.Success Then
-                LKViewModel = pDR.ModelList(0)
+                LKViewModel = New LKRelationshipTypeViewModel With {.LKRelationshipTypeModel = pDR.Model}
                 Await LoadLookups()
             End If
             Return pDR

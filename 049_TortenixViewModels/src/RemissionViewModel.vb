@@ -403,10 +403,10 @@ Public Class RemissionViewModel
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
     
             If LKViewModel Is Nothing Then
-                Using PupilProxy As New PupilProxy
-                    Dim ReplyContext As ServerModelListReplyContext(Of LKPupilModel) = Await PupilProxy.PupilLookupByPupilIDAsync(ID, False)
+                Using RemissionProxy As New RemissionProxy
+                    Dim ReplyContext As ServerLKModelReplyContext(Of LKRemissionModel) = Await RemissionProxy.RemissionLookupItemAsync(ID, False)
                     If ReplyContext.Success Then
-                        LKViewModel = ReplyContext.ModelList.Item(0)
+                        LKViewModel = New LKRemissionViewModel With {.LKRemissionModel = ReplyContext.Model}
                         Await LoadLookups()
                     End If
                     Return ReplyContext

@@ -446,11 +446,11 @@ Public Class RepairerViewModel
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
         ' If a lookup is already loaded, nothing is fetched and an empty reply is returned.
         If LKViewModel IsNot Nothing Then Return New ServerReplyContext
-        Using proxy As New PupilProxy
-            Dim modelReply As ServerModelListReplyContext(Of LKPupilModel) = Await proxy.PupilLookupByPupilIDAsync(ID, False)
+        Using proxy As New RepairerProxy
+            Dim modelReply As ServerLKModelReplyContext(Of LKRepairerModel) = Await proxy.RepairerLookupItemAsync(ID, False)
             If modelReply.Success Then
                 'Set the LKViewModel with the new data
-                LKViewModel = modelReply.ModelList(0)
+                LKViewModel = New LKRepairerViewModel With {.LKRepairerModel = modelReply.Model}
                 Await LoadLookups()
             End If
             Return modelReply

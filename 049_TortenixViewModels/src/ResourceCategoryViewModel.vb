@@ -438,10 +438,10 @@ Public Class ResourceCategoryViewModel
 
   Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
     If Me.LKViewModel Is Nothing Then
-      Using PupilProxy As New PupilProxy
-        Dim ServerModelListReplyContext As ServerModelListReplyContext(Of LKPupilModel) = Await PupilProxy.PupilLookupByPupilIDAsync(Me.ID, False)
+      Using ResourceCategoryProxy As New ResourceCategoryProxy
+        Dim ServerModelListReplyContext As ServerLKModelReplyContext(Of LKResourceCategoryModel) = Await ResourceCategoryProxy.ResourceCategoryLookupItemAsync(Me.ID, False)
         If ServerModelListReplyContext.Success Then
-          Me.LKViewModel = ServerModelListReplyContext.ModelList(0)
+          Me.LKViewModel = New LKResourceCategoryViewModel With {.LKResourceCategoryModel = ServerModelListReplyContext.Model}
           Await LoadLookups()
         End If
         Return ServerModelListReplyContext

@@ -2012,10 +2012,10 @@ Public Class ResourceGroupViewModel
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
         ' When a lookup view model is already set, only an empty reply is returned.
         If LKViewModel Is Nothing Then
-            Using proxy As New PupilProxy
-                Dim serverReply As ServerModelListReplyContext(Of LKPupilModel) = Await proxy.PupilLookupByPupilIDAsync(Me.ID, False)
+            Using proxy As New ResourceGroupProxy
+                Dim serverReply As ServerLKModelReplyContext(Of LKResourceGroupModel) = Await proxy.ResourceGroupLookupItemAsync(Me.ID, False)
                 If serverReply.Success Then
-                    LKViewModel = serverReply.ModelList(0)
+                    LKViewModel = New LKResourceGroupViewModel With {.LKResourceGroupModel = serverReply.Model}
                     Await LoadLookups()
                 End If
 

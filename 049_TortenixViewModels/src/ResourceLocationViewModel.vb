@@ -383,10 +383,10 @@ Public Class ResourceLocationViewModel
     Public Overrides Async Function GetLookupItem() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' The lookup row is loaded only once. An existing LKViewModel is kept.
         If Me.LKViewModel IsNot Nothing Then Return New Tortenix.Xperios.Core.ServerReplyContext()
-        Using proxy As New DataProxy.PupilProxy()
-            Dim LookupItem As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.LKPupilModel) = Await proxy.PupilLookupByPupilIDAsync(Me.ID, False)
+        Using proxy As New DataProxy.ResourceLocationProxy()
+            Dim LookupItem As Tortenix.Models.ServerLKModelReplyContext(Of Models.LKResourceLocationModel) = Await proxy.ResourceLocationLookupItemAsync(Me.ID, False)
             If LookupItem.Success Then
-                Me.LKViewModel = LookupItem.ModelList(0)
+                Me.LKViewModel = New LKResourceLocationViewModel With {.LKResourceLocationModel = LookupItem.Model}
                 Await LoadLookups()
             End If
             Return LookupItem

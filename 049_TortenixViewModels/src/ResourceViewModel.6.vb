@@ -19,12 +19,12 @@ Partial Public Class ResourceViewModel
             Return New ServerReplyContext
         End If
 
-        Using sp As New PupilProxy
-            Dim lkcrc As ServerModelListReplyContext(Of LKPupilModel) = Await sp.PupilLookupByPupilIDAsync(Me.ID, False)
+        Using sp As New ResourceProxy
+            Dim lkcrc As ServerLKModelReplyContext(Of LKResourceModel) = Await sp.ResourceLookupItemAsync(Me.ID, False)
             If lkcrc.Success = True Then
-                ' Only the first entry of the reply is kept, and lookups load only after a
+                ' The returned resource lookup row is kept, and lookups load only after a
                 ' successful reply.
-                Me.LKViewModel = lkcrc.ModelList(0)
+                Me.LKViewModel = New LKResourceViewModel With {.LKResourceModel = lkcrc.Model}
                 Await Me.LoadLookups
             End If
             ' The reply is returned even on failure, so the caller sees the server's result.

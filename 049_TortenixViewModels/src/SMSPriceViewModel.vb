@@ -400,12 +400,12 @@ Public Class SMSPriceViewModel
 	End Function
 
 	Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
-		Dim rc As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.LKPupilModel)
+		Dim rc As Tortenix.Models.ServerLKModelReplyContext(Of Tortenix.Models.LKSMSPriceModel)
 		If Me.LKViewModel Is Nothing Then
-			Using PupilProxy As New Tortenix.DataProxy.PupilProxy()
-				rc = Await PupilProxy.PupilLookupByPupilIDAsync(Me.ID, False)
+			Using SMSPriceProxy As New Tortenix.DataProxy.SMSPriceProxy()
+				rc = Await SMSPriceProxy.SMSPriceLookupItemAsync(Me.ID, False)
 				If rc.Success Then
-					Me.LKViewModel = rc.ModelList(0)
+					Me.LKViewModel = New LKSMSPriceViewModel With {.LKSMSPriceModel = rc.Model}
 					Await Me.LoadLookups()
 				End If
 				Return rc

@@ -302,10 +302,10 @@ Public Class SchoolCategoryViewModel
 
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
         If LKViewModel Is Nothing Then
-            Using DataProxy As New PupilProxy
-                Dim reply As ServerModelListReplyContext(Of LKPupilModel) = Await DataProxy.PupilLookupByPupilIDAsync(ID)
+            Using DataProxy As New SchoolCategoryProxy
+                Dim reply As ServerLKModelReplyContext(Of LKSchoolCategoryModel) = Await DataProxy.SchoolCategoryLookupItemAsync(ID)
                 If reply.Success Then
-                    LKViewModel = reply.ModelList(0)
+                    LKViewModel = New LKSchoolCategoryViewModel With {.LKSchoolCategoryModel = reply.Model}
                     Await LoadLookups()
                 End If
                 Return reply

@@ -285,19 +285,19 @@ Public Class SchoolTypeViewModel
         Return New ServerReplyContext
     End Function
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
-        ' Returns at once when a lookup model is already attached; otherwise only the first
-        ' element of the reply list is used.
+        ' Returns at once when a lookup model is already attached; otherwise the returned school
+        ' type lookup row is used.
         If LKViewModel Is Nothing = False Then Return New ServerReplyContext
 
         ' using client side proxy
-        Using _proxy As PupilProxy = New PupilProxy()
+        Using _proxy As SchoolTypeProxy = New SchoolTypeProxy()
 
-            Dim _serverReply As ServerModelListReplyContext(Of LKPupilModel) =
-                Await _proxy.PupilLookupByPupilIDAsync(Me.ID, False)
+            Dim _serverReply As ServerLKModelReplyContext(Of LKSchoolTypeModel) =
+                Await _proxy.SchoolTypeLookupItemAsync(Me.ID, False)
 
             If _serverReply.Success Then
                 ' assign new model
-                Me.LKViewModel = _serverReply.ModelList(0)
+                Me.LKViewModel = New LKSchoolTypeViewModel With {.LKSchoolTypeModel = _serverReply.Model}
                 ' load all items (LookupsLoaded = True)
                 Await LoadLookups()
 

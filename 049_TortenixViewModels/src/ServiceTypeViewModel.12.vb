@@ -13,12 +13,10 @@ Partial Public Class ServiceTypeViewModel
         ' going to the server.
         If IsNothing(LKViewModel) Then
 
-            Using oDataProxy As New PupilProxy
-                Dim replyLK = Await oDataProxy.PupilLookupByPupilIDAsync(ID, False)
+            Using oDataProxy As New ServiceTypeProxy
+                Dim replyLK = Await oDataProxy.ServiceTypeLookupItemAsync(ID, False)
                 If replyLK.Success Then
-                    ' A successful reply is taken to hold at least one item. Only the first is
-                    ' used.
-                    LKViewModel = replyLK.ModelList(0)
+                    LKViewModel = New LKServiceTypeViewModel With {.LKServiceTypeModel = replyLK.Model}
                     Await LoadLookups()
                 End If
                 Return replyLK

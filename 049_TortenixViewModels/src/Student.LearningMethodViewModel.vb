@@ -341,11 +341,11 @@ Public Class LearningMethodViewModel
         If Not LKViewModel Is Nothing Then
             Return New ServerReplyContext
         End If
-        Using proxy As New PupilProxy
-            Dim r = Await proxy.PupilLookupByPupilIDAsync(ID, False)
+        Using proxy As New LearningMethodProxy
+            Dim r = Await proxy.LearningMethodLookupItemAsync(ID, False)
             If r.Success Then
-                ' On success, the first entry of ModelList becomes the lookup row.
-                LKViewModel = CType(r.ModelList(0), ILKBaseViewModel)
+                ' On success, the returned learning method lookup row becomes the lookup row.
+                LKViewModel = New LKLearningMethodViewModel With {.LKLearningMethodModel = r.Model}
                 Await LoadLookups()
             End If
             reply = r

@@ -39,16 +39,16 @@ Partial Public Class StudyViewModel
 
     End Function
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
-        ' The pupil lookup is fetched only once. Later calls return an empty reply.
+        ' The study lookup is fetched only once. Later calls return an empty reply.
         If LKViewModel Is Nothing Then
-            Using Proxy = New PupilProxy
-                Dim task = Proxy.PupilLookupByPupilIDAsync(ID, False)
-                Dim LKPupil = Await task
-                If LKPupil.Success = True Then
-                    LKViewModel = LKPupil.ModelList(0)
+            Using Proxy = New StudyProxy
+                Dim task = Proxy.StudyLookupItemAsync(ID, False)
+                Dim LKStudy = Await task
+                If LKStudy.Success = True Then
+                    LKViewModel = New LKStudyViewModel With {.LKStudyModel = LKStudy.Model}
                     Await LoadLookups()
                 End If
-                Return LKPupil
+                Return LKStudy
             End Using
         Else
             Return New ServerReplyContext

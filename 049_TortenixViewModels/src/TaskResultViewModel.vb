@@ -734,10 +734,10 @@ Public Class TaskResultViewModel
 		If LKViewModel IsNot Nothing Then
 			Return New ServerReplyContext ' already have it so return success
 		End If 
-		Using PupilProxy As New PupilProxy
-			Dim context As ServerModelListReplyContext(Of LKPupilModel) = Await PupilProxy.PupilLookupByPupilIDAsync(Me.ID, False)
+		Using TaskResultProxy As New TaskResultProxy
+			Dim context As ServerLKModelReplyContext(Of LKTaskResultModel) = Await TaskResultProxy.TaskResultLookupItemAsync(Me.ID, False)
 			If context.Success Then
-				LKViewModel = context.ModelList(0)
+				LKViewModel = New LKTaskResultViewModel With {.LKTaskResultModel = context.Model}
 				'Check for any dependant lookup items
 				Await LoadLookups
 			End If

@@ -445,11 +445,11 @@ Public Class TeacherContractViewModel
 
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
         If LKViewModel Is Nothing Then
-            Using proxy As New PupilProxy
+            Using proxy As New TeacherContractProxy
                 With proxy
-                    Dim rc = Await .PupilLookupByPupilIDAsync(Me.ID, False)
+                    Dim rc = Await .TeacherContractLookupItemAsync(Me.ID, False)
                     If rc.Success Then
-                        Me.LKViewModel = rc.ModelList(0)
+                        Me.LKViewModel = New LKTeacherContractViewModel With {.LKTeacherContractModel = rc.Model}
                         Await LoadLookups()
                     End If
                     Return rc

@@ -20,15 +20,15 @@ Partial Public Class TeacherViewModel
     ''' </summary>
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
         If Me.LKViewModel Is Nothing Then
-            Using vmPupilProxy As New PupilProxy
-                Dim vmReply As ServerModelListReplyContext(Of LKPupilModel)
+            Using vmTeacherProxy As New TeacherProxy
+                Dim vmReply As ServerLKModelReplyContext(Of LKTeacherModel)
 
-                vmReply = Await vmPupilProxy.PupilLookupByPupilIDAsync(Me.ID, False)
+                vmReply = Await vmTeacherProxy.TeacherLookupItemAsync(Me.ID, False)
 
                 If vmReply.Success = True Then
-                    ' The first list item becomes the lookup entry, and the lookups are reloaded
+                    ' The returned teacher lookup row becomes the lookup entry, and the lookups are reloaded
                     ' after it is set.
-                    Me.LKViewModel = vmReply.ModelList(0)
+                    Me.LKViewModel = New LKTeacherViewModel With {.LKTeacherModel = vmReply.Model}
                     Await LoadLookups()
                 End If
 

@@ -527,10 +527,10 @@ Public Class TortenixFormViewModel
   End Function
   Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
     If LKViewModel Is Nothing Then
-      Using PupilProxy As New PupilProxy
-        Dim ServerModelListReplyContext = Await PupilProxy.PupilLookupByPupilIDAsync(ID, False)
+      Using TortenixFormProxy As New TortenixFormProxy
+        Dim ServerModelListReplyContext = Await TortenixFormProxy.TortenixFormLookupItemAsync(ID, False)
         If ServerModelListReplyContext.Success Then
-          LKViewModel = ServerModelListReplyContext.ModelList(0)
+          LKViewModel = New LKTortenixFormViewModel With {.LKTortenixFormModel = ServerModelListReplyContext.Model}
           Await LoadLookups()
         End If
         Return ServerModelListReplyContext

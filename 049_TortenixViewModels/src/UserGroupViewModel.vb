@@ -378,13 +378,13 @@ Public Class UserGroupViewModel
         ' returned.
         If Not LKViewModel Is Nothing Then Return New ServerReplyContext
         'Get the parent item  - this is normally loaded synchronously
-        Using pupilProxy As New PupilProxy
-            Dim pupilLK = Await pupilProxy.PupilLookupByPupilIDAsync(ID, False)
-            If pupilLK.Success = False Then Return pupilLK
+        Using userGroupProxy As New UserGroupProxy
+            Dim userGroupLK = Await userGroupProxy.UserGroupLookupItemAsync(ID, False)
+            If userGroupLK.Success = False Then Return userGroupLK
 
-            LKViewModel = pupilLK.ModelList(0)
+            LKViewModel = New LKUserGroupViewModel With {.LKUserGroupModel = userGroupLK.Model}
             Await LoadLookups()
-            Return pupilLK
+            Return userGroupLK
         End Using
 
     End Function

@@ -852,18 +852,18 @@ Public Class UserViewModel
 
     If LKViewModel Is Nothing Then
 
-      Dim PupilProxy As New DataProxy.PupilProxy()
-      Dim ServerModelListReplyContext As ServerModelListReplyContext(Of LKPupilModel)
+      Dim UserProxy As New DataProxy.UserProxy()
+      Dim ServerModelListReplyContext As ServerLKModelReplyContext(Of LKUserModel)
 
       Try
-        ServerModelListReplyContext = Await PupilProxy.PupilLookupByPupilIDAsync(ID, False)
+        ServerModelListReplyContext = Await UserProxy.UserLookupItemAsync(ID, False)
         If ServerModelListReplyContext.Success Then
-          LKViewModel = ServerModelListReplyContext.ModelList(0)
+          LKViewModel = New LKUserViewModel With {.LKUserModel = ServerModelListReplyContext.Model}
           Await LoadLookups()
         End If
         Return ServerModelListReplyContext
       Finally
-        If PupilProxy IsNot Nothing Then PupilProxy.Dispose()
+        If UserProxy IsNot Nothing Then UserProxy.Dispose()
       End Try
 
     Else

@@ -336,11 +336,11 @@ Public Class VATCodeViewModel: Inherits RecordCardBaseViewModel (Of VATCodeModel
 
 	Public Overrides Async Function GetLookupItem() As Task (Of ServerReplyContext)
 		If MyBase.LKViewModel Is Nothing Then
-			Using PupilProxy As New Tortenix.DataProxy.PupilProxy()
-				Dim lkListReply As ServerModelListReplyContext(Of LKPupilModel) = Await PupilProxy.PupilLookupByPupilIDAsync(Me.ID, False)
+			Using VATCodeProxy As New Tortenix.DataProxy.VATCodeProxy()
+				Dim lkListReply As ServerLKModelReplyContext(Of LKVATCodeModel) = Await VATCodeProxy.VATCodeLookupItemAsync(Me.ID, False)
 				With lkListReply
 					If .Success Then
-						LKViewModel = .ModelList(0)
+						LKViewModel = New LKVATCodeViewModel With {.LKVATCodeModel = lkListReply.Model}
                         Await LoadLookups()
 					End If
 				End With

@@ -943,10 +943,10 @@ Public Class VisionObservationCategoryViewModel
           ' Loads only when no lookup row is set yet. Otherwise an empty reply comes back and
           ' nothing is fetched.
           If Me.LKViewModel Is Nothing Then
-              Using PupilProxy As New PupilProxy
-                  Dim reply As ServerModelListReplyContext(Of LKPupilModel) = Await PupilProxy.PupilLookupByPupilIDAsync(Me.ID, False)
+              Using VisionObservationCategoryProxy As New VisionObservationCategoryProxy
+                  Dim reply As ServerLKModelReplyContext(Of LKVisionObservationCategoryModel) = Await VisionObservationCategoryProxy.VisionObservationCategoryLookupItemAsync(Me.ID, False)
                   If reply.Success Then
-                      Me.LKViewModel = reply.ModelList(0)
+                      Me.LKViewModel = New LKVisionObservationCategoryViewModel With {.LKVisionObservationCategoryModel = reply.Model}
                       Await Me.LoadLookups()
                   End If
                   Return reply

@@ -1747,13 +1747,11 @@ Inherits RecordCardBaseViewModel(Of VisionObservationQuestionModel)
 
         ' The Using block disposes the proxy when the method leaves, including on the early return
         ' of the reply.
-        Using LKProxy As New PupilProxy
+        Using LKProxy As New VisionObservationQuestionProxy
 
-            Dim LKReply As ServerModelListReplyContext(Of LKPupilModel) = Await LKProxy.PupilLookupByPupilIDAsync(ID, False)
+            Dim LKReply As ServerLKModelReplyContext(Of LKVisionObservationQuestionModel) = Await LKProxy.VisionObservationQuestionLookupItemAsync(ID, False)
             If LKReply.Success Then
-                ' Takes the first row of the reply. The request is made by ID, so at most one row
-                ' is used.
-                LKViewModel = LKReply.ModelList(0)
+                LKViewModel = New LKVisionObservationQuestionViewModel With {.LKVisionObservationQuestionModel = LKReply.Model}
                 Await LoadLookups()
             End If
 

@@ -849,10 +849,10 @@ Public Class VisionObservationSectionViewModel
     '
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
         If Me.LKViewModel Is Nothing Then
-            Using proxy As PupilProxy = New PupilProxy
-                Dim lkrc As ServerModelListReplyContext(Of LKPupilModel) = Await proxy.PupilLookupByPupilIDAsync(Me.ID, False)
+            Using proxy As VisionObservationSectionProxy = New VisionObservationSectionProxy
+                Dim lkrc As ServerLKModelReplyContext(Of LKVisionObservationSectionModel) = Await proxy.VisionObservationSectionLookupItemAsync(Me.ID, False)
                 If lkrc.Success Then
-                    Me.LKViewModel = CType(lkrc.ModelList(0), ILKBaseViewModel)
+                    Me.LKViewModel = New LKVisionObservationSectionViewModel With {.LKVisionObservationSectionModel = lkrc.Model}
                     Await Me.LoadLookups()
                 End If
                 Return lkrc

@@ -267,10 +267,10 @@ Public Class VisionObservationViewModel
   Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
     ' The lookup view model is loaded only once per instance.
     If Not LKViewModel Is Nothing Then Return New ServerReplyContext() 'If lkviewmodel is already loaded, just exit
-    Using PupilProxy As New PupilProxy
-      Dim srvLKmodelreply As ServerModelListReplyContext(Of LKPupilModel) = Await PupilProxy.PupilLookupByPupilIDAsync(ID)
+    Using VisionObservationProxy As New VisionObservationProxy
+      Dim srvLKmodelreply As ServerLKModelReplyContext(Of LKVisionObservationModel) = Await VisionObservationProxy.VisionObservationLookupItemAsync(ID)
       If srvLKmodelreply.Success Then
-        LKViewModel = srvLKmodelreply.ModelList(0)
+        LKViewModel = New LKVisionObservationViewModel With {.LKVisionObservationModel = srvLKmodelreply.Model}
         Await LoadLookups()
       End If
       Return srvLKmodelreply

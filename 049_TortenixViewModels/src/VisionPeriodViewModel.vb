@@ -479,13 +479,13 @@ Public Class VisionPeriodViewModel
 
 
 	Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
-		Dim ServerModelListReplyContext As ServerModelListReplyContext(Of LKPupilModel)
+		Dim ServerModelListReplyContext As ServerLKModelReplyContext(Of LKVisionPeriodModel)
 		' A lookup row that is already set is kept and no call is made.
 		If LKViewModel IsNot Nothing Then Return New ServerReplyContext
-		Using proxy As New PupilProxy()
-			ServerModelListReplyContext = Await proxy.PupilLookupByPupilIDAsync(Me.ID, False)
+		Using proxy As New VisionPeriodProxy()
+			ServerModelListReplyContext = Await proxy.VisionPeriodLookupItemAsync(Me.ID, False)
 			If ServerModelListReplyContext.Success Then
-				LKViewModel = ServerModelListReplyContext.ModelList(0)
+				LKViewModel = New LKVisionPeriodViewModel With {.LKVisionPeriodModel = ServerModelListReplyContext.Model}
 				Await LoadLookups()
 			End If
 			Return ServerModelListReplyContext

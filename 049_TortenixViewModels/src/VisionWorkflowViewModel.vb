@@ -348,10 +348,10 @@ Public Class VisionWorkflowViewModel
 
 	Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
 		If LKViewModel Is Nothing Then
-			Using Proxy As New PupilProxy
-				Dim Reply As ServerModelListReplyContext(Of LKPupilModel) = Await Proxy.PupilLookupByPupilIDAsync(ID, False)
+			Using Proxy As New VisionWorkflowProxy
+				Dim Reply As ServerLKModelReplyContext(Of LKVisionWorkflowModel) = Await Proxy.VisionWorkflowLookupItemAsync(ID, False)
 				If Reply.Success Then
-					LKViewModel = CType(Reply.ModelList(0), ILKBaseViewModel)
+					LKViewModel = New LKVisionWorkflowViewModel With {.LKVisionWorkflowModel = Reply.Model}
 					Await LoadLookups()
 				End If
 				Return Reply

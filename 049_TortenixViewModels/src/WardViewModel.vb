@@ -710,11 +710,11 @@ Public Class WardViewModel
     ' The lookup row is fetched only once; a view model that is already set is kept.
     If LKViewModel IsNot Nothing Then Return New ServerReplyContext
 
-    Using proxy As New PupilProxy
+    Using proxy As New WardProxy
       'Call proxy to get data
-      Dim result = Await proxy.PupilLookupByPupilIDAsync(ID, False)
+      Dim result = Await proxy.WardLookupItemAsync(ID, False)
       If result.Success Then
-        LKViewModel = result.ModelList(0)
+        LKViewModel = New LKWardViewModel With {.LKWardModel = result.Model}
         Await LoadLookups()
       End If
       Return result
