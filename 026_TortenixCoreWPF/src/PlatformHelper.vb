@@ -376,12 +376,12 @@ Public Class PlatformHelper
         End If
     End Function
 
-    Public Function WPF_Question(ByVal Title As String, ByVal Message As String, ByVal IncludeCancel As Boolean) As Boolean
+    Public Function WPF_Question(ByVal Title As String, ByVal Message As String, ByVal IncludeCancel As Boolean) As Integer
         If Application.Current Is Nothing Then
             If (MessageBox.Show(Message, Title, MessageBoxButton.YesNoCancel) = MessageBoxResult.Yes) Then
-                Return True
+                Return 1
             End If
-            Return False
+            Return 0
         ElseIf Application.Current.Dispatcher.CheckAccess Then
 
             Dim MDW As New winQuestion
