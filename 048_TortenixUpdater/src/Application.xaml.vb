@@ -1,0 +1,6 @@
+''' <summary>
+''' The start window comes from StartupUri in Application.xaml.
+''' </summary>
+Class Application
+
+End Class
