@@ -264,14 +264,23 @@ Public Class ViewLoader
     End Function
 
     ''' <summary>
-    ''' V5 has no mail or communication editor view (the current program's ucEmail/ucSMS stand in 030).
+    ''' Opens the prepared mail in winMail, which the mail's CloseAction closes.
     ''' </summary>
     Public Sub SendMail(MailViewModel As Object) Implements IViewLoader.SendMail
-        Throw New NotSupportedException("V5 has no mail editor view.")
+        If Not Application.Current.Dispatcher.CheckAccess() Then
+            Application.Current.Dispatcher.Invoke(Sub() SendMail(MailViewModel))
+            Return
+        End If
+        Dim window As New winMail With {.DataContext = MailViewModel}
+        MailViewModel.CloseAction = New Action(Sub() window.Close())
+        window.Show()
     End Sub
 
+    ''' <summary>
+    ''' V5 has one mail window, which a communication opens as a mail does.
+    ''' </summary>
     Public Sub ProcessCommunication(CommunicationsViewModel As ICommunicationsViewModel) Implements IViewLoader.ProcessCommunication
-        Throw New NotSupportedException("V5 has no communication editor view.")
+        SendMail(CommunicationsViewModel)
     End Sub
 
 End Class
