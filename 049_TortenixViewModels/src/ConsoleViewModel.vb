@@ -3082,6 +3082,8 @@ Public Class ConsoleViewModel
         CollectionDisplayContainerViewModel = New CollectionDisplayContainerViewModel With {
                 .DisplayPanelCollectionViewModel = New DisplayPanelCollectionViewModel
             }
+        ' An auto-property, so the console's centre panel learns of the new container from this.
+        RaisePropertyChanged("CollectionDisplayContainerViewModel")
 
         Dim HamburgerMenuItems As New ObservableCollection(Of ToolBarItem)
         ' Items are ordered by ItemPosition, with ties broken alphabetically by ItemName.
