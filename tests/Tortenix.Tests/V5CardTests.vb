@@ -24,6 +24,8 @@ Public Class V5CardTests
     Private ReadOnly RanBackgroundThreads As Boolean = Bootstrapper.RunBackgroundThreads
     Private ReadOnly WasOffline As Boolean = Tortenix.Core.BaseProxy.WorkOffline
     Private ReadOnly HadInternet As Boolean = Tortenix.Core.BaseProxy.InternetConnection
+    Private ReadOnly Console As ConsoleViewModel = EnsembleViewModel.ConsoleViewModel
+    Private ReadOnly DatabaseManager As DatabaseManagerViewModel = EnsembleViewModel.DatabaseManagerViewModel
 
     Public Sub New()
         Bootstrapper.IsDesignMode = False
@@ -40,6 +42,8 @@ Public Class V5CardTests
         Tortenix.Core.BaseProxy.WorkOffline = WasOffline
         Tortenix.Core.BaseProxy.InternetConnection = HadInternet
         Bootstrapper.PlatformHelper = Nothing
+        EnsembleViewModel.ConsoleViewModel = Console
+        EnsembleViewModel.DatabaseManagerViewModel = DatabaseManager
         Bootstrapper.RunBackgroundThreads = RanBackgroundThreads
         Bootstrapper.IsDesignMode = WasDesignMode
         Try
