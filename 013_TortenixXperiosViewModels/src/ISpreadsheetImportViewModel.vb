@@ -23,5 +23,15 @@ Public Interface ISpreadsheetImportViewModel
     ReadOnly Property GetFirstErrorMessage As String
     Sub Reset()
     Property DataModelList As List(Of IImportModel)
+    ''' <summary>
+    ''' Reads the file's rows as records of SpreadsheetDataType (validated), each knowing this sheet
+    ''' as its ParentViewModel. ImportName names the import in the message of a file that can't be
+    ''' opened; ImportTable, the records it fills, is the caller's note.
+    ''' </summary>
+    Function ImportSpreadsheetAsync(Filename As String, ImportName As String, ImportTable As String) As Task(Of List(Of IImportModel))
+    ''' <summary>
+    ''' Called once the rows have been taken: reports the sheet's first issue, if any.
+    ''' </summary>
+    Function CheckForImportCompletedAsync() As Task
 
 End Interface

@@ -15,7 +15,7 @@ Imports Zendevio.Models
 Partial Public Class DataServer
 
     Private Shared ReadOnly V5Models As New ModelSet With {.ModelAssembly = GetType(Tortenix.Models.ContactBaseModel).Assembly,
-        .ModelNamespace = "Tortenix.Models.", .ContactBaseModel = GetType(Tortenix.Models.ContactBaseModel), .TablesFromProperties = True}
+        .ModelNamespace = "Tortenix.Models.", .ContactBaseModel = GetType(Tortenix.Models.ContactBaseModel)}
 
     ''' <summary>
     ''' A request in V5's form: its key is taken from the Authorization header and its action loses

@@ -25,16 +25,15 @@ Partial Public Class DataServer
 
     ' Dates are kept as text in one fixed form, so that comparing the text compares the dates.
     Private Const DateFormat As String = "yyyy-MM-dd HH:mm:ss.fff"
+    Private Shared ReadOnly ModelAssembly As Assembly = GetType(DatabaseCacheModel).Assembly
     ' The models the tables are made from: 038's for the current program's proxies, 033's for V5's;
     ' each request sets its own under Gate.
     Private Class ModelSet
         Public ModelAssembly As Assembly
         Public ModelNamespace As String
         Public ContactBaseModel As Type
-        ' Models that carry no GetCreateSQLite: every one a route names is made from its properties.
-        Public TablesFromProperties As Boolean
     End Class
-    Private Shared ReadOnly XperiosModels As New ModelSet With {.ModelAssembly = GetType(DatabaseCacheModel).Assembly, .ModelNamespace = "Tortenix.Xperios.Models.", .ContactBaseModel = GetType(ContactBaseModel)}
+    Private Shared ReadOnly XperiosModels As New ModelSet With {.ModelAssembly = ModelAssembly, .ModelNamespace = "Tortenix.Xperios.Models.", .ContactBaseModel = GetType(ContactBaseModel)}
     Private ModelSource As ModelSet = XperiosModels
     ' Checked in this order: a list route before the single one, which would also match it.
     Private Shared ReadOnly Routes As Regex() = {
@@ -47,7 +46,7 @@ Partial Public Class DataServer
     Private ReadOnly Listener As New HttpListener
     Private ReadOnly BasePath As String
     Private ReadOnly DataFolder As String
-    Private ReadOnly MasterAPIKeys As String()
+    Private ReadOnly MasterAPIKey As String
     Private ReadOnly Gate As New Object
     Private ReadOnly Tables As New Dictionary(Of String, ModelTable)(StringComparer.OrdinalIgnoreCase)
 
@@ -67,8 +66,7 @@ Partial Public Class DataServer
         Listener.Prefixes.Add(Prefix)
         BasePath = PrefixUri.AbsolutePath
         Me.DataFolder = DataFolder
-        ' Several keys, separated by commas, may name the master database.
-        Me.MasterAPIKeys = MasterAPIKey.Split(","c)
+        Me.MasterAPIKey = MasterAPIKey
         Directory.CreateDirectory(DataFolder)
     End Sub
 
@@ -90,6 +88,7 @@ Partial Public Class DataServer
     End Function
 
     Private Sub Serve(Context As HttpListenerContext)
+        If Context.Request.Headers("x-ms-version") IsNot Nothing OrElse Context.Request.QueryString("sv") IsNot Nothing Then ServeBlob(Context) : Return
         Dim Status As Integer = 200
         Dim Reply As Object
         Try
@@ -136,6 +135,7 @@ Partial Public Class DataServer
                 Execute(Db, "CREATE TABLE IF NOT EXISTS tblSyncTables(TableName nvarchar(128) Not NULL Primary Key, VersionNo Int)")
                 Execute(Db, "CREATE TABLE IF NOT EXISTS tblDeleteLog(TableName text Not NULL, RecordID text Not NULL, DeletedDateTime datetime Not NULL)")
 
+                If Controller.Equals("CalculationManager", StringComparison.OrdinalIgnoreCase) Then Return CalculateFee(Db, Action, Body, Status)
                 Select Case Controller.ToLowerInvariant & "/" & Action.ToLowerInvariant
                     Case "connectionmanager/checkconnection"
                         Return New ServerReplyContext
@@ -147,6 +147,10 @@ Partial Public Class DataServer
                         Return GetFullTableList(Db, DatabaseFile)
                     Case "configuration/selectsummary"
                         Return New ServerModelListReplyContext(Of IBaseModel) With {.ModelList = SelectSummary(Db)}
+                    Case "releasenote/selectlatest", "advert/selectcurrent", "sqlmanager/checkdeleteallowed" : Return ConsoleRoute(Db, Controller & "/" & Action, Query)
+                    Case "azureblobmanager/readtext", "azureblobmanager/savetext", "azureblobmanager/readbytearray", "azureblobmanager/savebytearray", "azureblobmanager/deleteblob", "azureblobmanager/listtortenixcontainer", "azureblobmanager/getcontainersecureuri", "azureblobmanager/getconnectionstring" : Return BlobRoute(Action, Query, Body)
+                    Case "contactactivityattachment/lookuplist"
+                        Return LookupList(Db, "ContactActivityAttachment", "AttachmentName", Body)
                     Case "zendevioad/getuserbyid", "zendevioad/createuser"
                         Return ServeDirectory(Db, Action, Query, Body)
                 End Select
@@ -180,7 +184,8 @@ Partial Public Class DataServer
     Private Function ResolveDatabase(Key As String) As String
         If String.IsNullOrEmpty(Key) Then Return Nothing
         Dim MasterFile = Path.Combine(DataFolder, "Master.db")
-        If MasterAPIKeys.Contains(Key) Then Return MasterFile
+        ' Several keys, separated by commas, may name the master database.
+        If MasterAPIKey.Split(","c).Contains(Key) Then Return MasterFile
         Using Db As New SqliteConnection("Data Source=" & MasterFile)
             Db.Open()
             Using Cmd As New SqliteCommand("Select count(*) from sqlite_master where type = 'table' and name = 'tblCustomer'", Db)
@@ -205,7 +210,7 @@ Partial Public Class DataServer
         Dim ModelType = ModelSource.ModelAssembly.GetType(ModelSource.ModelNamespace & Name & "Model", False, True)
         Dim Create = ModelType?.GetMethod("GetCreateSQLite", BindingFlags.Public Or BindingFlags.Static, Nothing, {GetType(Boolean)}, Nothing)
         If ModelType Is Nothing OrElse Not GetType(IBaseModel).IsAssignableFrom(ModelType) Then Return Nothing
-        If Create Is Nothing AndAlso Not GetType(RecordCardBaseModel).IsAssignableFrom(ModelType) AndAlso Not ModelSource.TablesFromProperties Then Return Nothing
+        If Create Is Nothing AndAlso Not GetType(RecordCardBaseModel).IsAssignableFrom(ModelType) AndAlso Not GetType(ListBaseModel).IsAssignableFrom(ModelType) Then Return Nothing
         Table = New ModelTable With {.ModelType = ModelType, .CreateSQL = If(Create Is Nothing, GetCreateFromProperties(ModelType), CType(Create.Invoke(Nothing, {False}), List(Of String)))}
         Table.TableName = Regex.Match(Table.CreateSQL(0), "CREATE\s+TABLE\s+\[?(\w+)", RegexOptions.IgnoreCase).Groups(1).Value
         For Each Prop In ModelType.GetProperties(BindingFlags.Public Or BindingFlags.Instance)
@@ -216,10 +221,10 @@ Partial Public Class DataServer
     End Function
 
     ''' <summary>
-    ''' The table of a record model that has no GetCreateSQLite (the configuration: one record on the
-    ''' server, which no local cache holds, so it goes into no tblSyncTables; and V5's models): a
-    ''' column for each of the model's own values, keyed on the one named as the model, and the
-    ''' columns that every GetCreateSQLite ends with.
+    ''' The table of a record or list model that has no GetCreateSQLite (the configuration, one record
+    ''' on the server; a contact activity's attachments), which no local cache holds, so it goes into
+    ''' no tblSyncTables; and V5's models: a column for each of the model's own values, keyed on the
+    ''' one named as the model, and the columns that every GetCreateSQLite ends with.
     ''' </summary>
     Private Shared Function GetCreateFromProperties(ModelType As Type) As List(Of String)
         Dim Name = ModelType.Name.Substring(0, ModelType.Name.Length - "Model".Length)
