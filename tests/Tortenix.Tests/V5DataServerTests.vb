@@ -28,6 +28,10 @@ Public Class V5DataServerTests
     Private ReadOnly ZendevioID As Guid = Guid.NewGuid
     Private ReadOnly WasDesignMode As Boolean = Bootstrapper.IsDesignMode
     Private ReadOnly RanBackgroundThreads As Boolean = Bootstrapper.RunBackgroundThreads
+    Private ReadOnly HadInternet As Boolean = Tortenix.Core.BaseProxy.InternetConnection
+    Private ReadOnly WasLive As Boolean = Tortenix.Core.BaseProxy.LiveConnection
+    Private ReadOnly WasConsole As ConsoleViewModel = EnsembleViewModel.ConsoleViewModel
+    Private ReadOnly WasDatabaseManager As DatabaseManagerViewModel = EnsembleViewModel.DatabaseManagerViewModel
 
     Public Sub New()
         Server = New StandInServer(Path.Combine(Folder, "server"))
@@ -40,7 +44,7 @@ Public Class V5DataServerTests
         ZendevioBaseProxy.SetWebAccessDefaults(Function() Task.FromResult(ZendevioClient), False)
         Tortenix.Core.BaseProxy.InternetConnection = True
         Tortenix.Core.BaseProxy.LiveConnection = True
-        ProxyHelper.CustomerAPIKey = ""
+        ProxyHelper.CustomerAPIKey = ""   ' no customer is picked yet
         Bootstrapper.IsDesignMode = False
         Bootstrapper.RunBackgroundThreads = False
         Bootstrapper.Bind(Of Tortenix.Core.ICommandFactory, Tortenix.Core.WPF.GenericCommand)()
@@ -56,6 +60,12 @@ Public Class V5DataServerTests
         LocalDatabase.CloseLocalDatabase()
         Server.Dispose()
         DataProxy.TortenixBaseProxy.DataServerAddress = ""
+        ProxyHelper.CustomerAPIKey = ""
+        DataProxy.TortenixBaseProxy.SetWebAccessDefaults(False)
+        Tortenix.Core.BaseProxy.InternetConnection = HadInternet
+        Tortenix.Core.BaseProxy.LiveConnection = WasLive
+        EnsembleViewModel.ConsoleViewModel = WasConsole
+        EnsembleViewModel.DatabaseManagerViewModel = WasDatabaseManager
         Bootstrapper.PlatformHelper = Nothing
         Bootstrapper.ZendevioAuthentication = Nothing
         Bootstrapper.IsDesignMode = WasDesignMode
@@ -227,7 +237,8 @@ Public Class V5DataServerTests
     End Class
 
     ''' <summary>
-    ''' V5's ViewLoader (050) makes WPF views; these stand in for the record card's and its list's.
+    ''' V5's ViewLoader (050) makes WPF views; these stand in for the record card's and its list's,
+    ''' and the loader's other calls do nothing.
     ''' </summary>
     Private Class TestViews
         Inherits RealProxy
@@ -238,11 +249,8 @@ Public Class V5DataServerTests
 
         Public Overrides Function Invoke(Message As IMessage) As IMessage
             Dim Method = CType(Message, IMethodCallMessage)
-            Select Case Method.MethodName
-                Case NameOf(IViewLoader.GetMenuItemLKView), NameOf(IViewLoader.GetMenuItemRecordCardView)
-                    Return New ReturnMessage(New View, Nothing, 0, Method.LogicalCallContext, Method)
-            End Select
-            Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
+            Dim Result As Object = If(Method.MethodName.StartsWith("GetMenuItem"), New View, Nothing)
+            Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
         End Function
     End Class
 
