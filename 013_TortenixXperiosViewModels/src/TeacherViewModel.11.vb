@@ -1,5 +1,3 @@
-#If NET45 = 1 OrElse NET471 = 1 OrElse NET472 = 1 OrElse NET48 = 1 Then
-#Else
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
@@ -105,4 +103,3 @@ Partial Public Class TeacherViewModel
 #End Region
 
 End Class
-#End If

@@ -16,6 +16,8 @@ Partial Public Class TeacherViewModel
 
         Dim replyContext = Await Me.LoadTeacherQualificationsAsync()
 
+        replyContext = Await Me.LoadTeacherCoursesAsync()
+
         Return replyContext
 
     End Function
@@ -58,7 +60,9 @@ Partial Public Class TeacherViewModel
 
         Next
 
-        Return New ServerReplyContext()
+        ' Courses are saved before the root update, and their reply becomes the result when
+        ' all deletes succeeded.
+        Return Await Me.SaveTeacherCoursesAsync()
 
     End Function
 
@@ -98,9 +102,75 @@ Partial Public Class TeacherViewModel
             If Not reply.Success Then Return reply
         End If
 
-        Return New ServerReplyContext()
+        ' Children are saved first, so any failure there returns before the final teacher save
+        ' step runs.
+        Return Await Me.AfterSaveTeacherAsync()
     End Function
 
 #End Region ' Overrides
+
+#Region "Courses"
+
+    Private m_TeacherCourseViewModelCollection As TeacherCourseViewModelCollection
+
+    ''' <summary>
+    ''' The teacher's courses: Nothing until LoadTeacherCoursesAsync first runs.
+    ''' </summary>
+    Public Property TeacherCourseViewModelCollection As TeacherCourseViewModelCollection
+        Get
+            Return m_TeacherCourseViewModelCollection
+        End Get
+        Set(value As TeacherCourseViewModelCollection)
+            If Me.ChangePropertyValue(m_TeacherCourseViewModelCollection, value, "") Then
+                RaisePropertyChanged("TeacherCourseViewModelCollection")
+            End If
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Loads the teacher's courses as LoadTeacherQualificationsAsync loads the qualifications: the
+    ''' collection is made on the first load and given the card's view mode, and the list is
+    ''' refreshed even when the load fails; the reply is the load's.
+    ''' </summary>
+    Public Async Function LoadTeacherCoursesAsync() As Task(Of ServerReplyContext)
+
+        If Me.TeacherCourseViewModelCollection Is Nothing Then
+            Me.TeacherCourseViewModelCollection = New TeacherCourseViewModelCollection(RootViewModel, Me, True)
+        End If
+        Me.TeacherCourseViewModelCollection.ViewMode = Me.ViewMode
+
+        Dim replyContext As ServerModelListReplyContext(Of TeacherCourseModel) = Await Me.TeacherCourseViewModelCollection.GetItemsByTeacherIDAsync(Me.TeacherID, True)
+
+        Me.TeacherCourseViewModelCollection.RefreshCollectionList(SetCurrentRecordEnum.FirstRecord)
+
+        Return replyContext.ToServerReplyContext
+
+    End Function
+
+    ''' <summary>
+    ''' Saves the courses added, changed or deleted since they loaded (none while they have not been
+    ''' loaded); the reply is the save's.
+    ''' </summary>
+    Public Async Function SaveTeacherCoursesAsync() As Task(Of ServerReplyContext)
+
+        If Me.TeacherCourseViewModelCollection Is Nothing Then Return New ServerReplyContext()
+
+        Return Await Me.TeacherCourseViewModelCollection.UpdateListAsync(ObjectStateActionEnum.Insert Or ObjectStateActionEnum.Update Or ObjectStateActionEnum.Delete)
+
+    End Function
+
+    ''' <summary>
+    ''' The last step of the teacher's save, once the teacher and its children are saved: the course
+    ''' list shows what was saved, and the record card's own after-update step runs.
+    ''' </summary>
+    Private Async Function AfterSaveTeacherAsync() As Task(Of ServerReplyContext)
+
+        Me.TeacherCourseViewModelCollection?.RefreshCollectionList(SetCurrentRecordEnum.KeepCurrent)
+
+        Return Await MyBase.AfterUpdateProcessUserCodeAsync()
+
+    End Function
+
+#End Region ' Courses
 
 End Class
