@@ -7,7 +7,7 @@ Partial Public Class ContactViewModel
     Implements IActivityServiceViewModel
 
     Public Overrides Async Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
-        Dim rslt As New ServerReplyContext
+        Dim rslt As ServerReplyContext = Await Me.SaveChildVMListAsync()
         If Me.UserViewModel IsNot Nothing AndAlso Me.UserViewModel.ItemModel IsNot Nothing Then
             Await Me.UserViewModel.SaveDataAsync()
             If Me.UserViewModel.InviteEmailRequired AndAlso (Me.Email <> "" Or Me.WorkEmail <> "") Then
@@ -158,6 +158,24 @@ Partial Public Class ContactViewModel
             Using prx As New ContactProxy(True, False)
                 Dim syncrslt As ServerReplyContext = Await prx.SyncUserDataWithMasterDatabase(Me.ItemModel)
             End Using
+        End If
+        Return rslt
+    End Function
+
+    ''' <summary>
+    ''' Saves the contact's own child lists whose rows hang on the contact alone (its contact
+    ''' activities and its non-working times), once the contact's row is written and before its
+    ''' type cards are saved; the first failed save is the reply. The lists tied to activities and
+    ''' the ledger keep their order in AfterUpdateProcessUserCodeAsync.
+    ''' </summary>
+    Private Async Function SaveChildVMListAsync() As Task(Of ServerReplyContext)
+        Dim rslt As New ServerReplyContext
+        If Me.ContactActivityViewModelCollection IsNot Nothing Then
+            rslt = Await Me.ContactActivityViewModelCollection.UpdateListAsync(ObjectStateActionEnum.All)
+            If Not rslt.Success Then Return rslt
+        End If
+        If Me.NonWorkingTimeViewModelCollection IsNot Nothing Then
+            rslt = Await Me.NonWorkingTimeViewModelCollection.UpdateListAsync(ObjectStateActionEnum.All)
         End If
         Return rslt
     End Function
