@@ -121,6 +121,20 @@ Public Class LKActivityRateViewModel
         End Get
     End Property
 
+    ''' <summary>
+    ''' The rate's account code, which the lookup's filter text may match as well as the
+    ''' description.
+    ''' </summary>
+    Public ReadOnly Property AccountCode As String
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKActivityRateModel Is Nothing Then
+                Return "(AccountCode Value)"
+            Else
+                Return LKActivityRateModel.AccountCode
+            End If
+        End Get
+    End Property
+
 
     Public ReadOnly Property ActivityRateType As String Implements ILKActivityRateViewModel.ActivityRateType
         Get

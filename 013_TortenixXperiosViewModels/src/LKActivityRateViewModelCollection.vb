@@ -38,7 +38,9 @@ Public Class LKActivityRateViewModelCollection
                     If IncludeArchive Then
                         Return VMLK.Where(Function(x) x.ActivityRateDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(LookupTakeNo)
                     Else
-                        Return VMLK.Where(Function(x) x.ActivityRateDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(LookupTakeNo)
+                        ' Without archived rates, the filter text may match either the description
+                        ' or the account code, ignoring case.
+                        Return VMLK.Where(Function(x) (x.ActivityRateDsc.ToLower.StartsWith(LKFilter.ToLower) OrElse x.AccountCode.ToLower.StartsWith(LKFilter.ToLower)) AndAlso x.Archive = False).Take(LookupTakeNo)
                     End If
 
                 End If

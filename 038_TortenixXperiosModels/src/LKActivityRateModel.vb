@@ -134,6 +134,13 @@ Public Class LKActivityRateModel
     Public Property BillingMethod() As String
 
     ''' <summary>
+    ''' The account code the rate is billed under, which the rate lookup's filter text may match
+    ''' as well as the description; empty until a value is set.
+    ''' </summary>
+    <System.Runtime.Serialization.DataMember()> _
+    Public Property AccountCode() As String = ""
+
+    ''' <summary>
     ''' Gets and sets the value for the Archive property.
     ''' </summary>
     Public Overloads Property Archive() As Boolean Implements Core.ILKRowBaseModel.Archive
