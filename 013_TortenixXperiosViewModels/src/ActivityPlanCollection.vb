@@ -223,7 +223,7 @@ Partial Public Class ActivityPlanViewModelCollection
         Dim AcademicYearDate = New Date(AcademicYearNo, XperiosViewModel.CurrentConfiguration.StartAcademicYearMonth, 1)
 
         Dim ActivityList = From f In VmList
-                               Where f.StartDate < AcademicYearDate.AddYears(1) AndAlso (f.EndDate Is Nothing OrElse f.EndDate.Value >= AcademicYearDate)
+                               Where f.Academic_Year_No = AcademicYearNo
 
         ' A 36-character filter that parses as a Guid selects that activity from the whole VmList.
         ' The academic year and every later filter are ignored. A 36-character string that fails
@@ -277,7 +277,10 @@ Partial Public Class ActivityPlanViewModelCollection
                        Where ServiceTypeModel.IsTuitionServiceType(CType(f.ServiceType_ServiceTypeCategory, ServiceTypeModel.ServiceTypeCategoryEnum)) AndAlso Me.ServiceTypeTuitionFilter.Contains(CType(f.ServiceType_ServiceTypeCategory, ServiceTypeModel.ServiceTypeCategoryEnum))
         End If
 
+        ' Non-tuition plans are hidden only when a configuration exists and
+        ' SplitTuitionAndActivityPlans is set. A missing NonTuitionActivity value counts as False.
         Return From f In ActivityList
+               Where Not (f.ActivityPlanType_NonTuitionActivity.GetValueOrDefault(False) AndAlso (XperiosViewModel.CurrentConfiguration IsNot Nothing AndAlso XperiosViewModel.CurrentConfiguration.SplitTuitionAndActivityPlans))
     End Function
 
     ''' <summary>
@@ -288,12 +291,15 @@ Partial Public Class ActivityPlanViewModelCollection
         Select Case LKName
             Case "ServiceType"
                 If ScheduleOwnerType = XperiosEnums.ScheduleOwnerTypeEnum.Undefined Then
+                    Return LKList.Where(Function(a As ILKServiceTypeViewModel) a.IsSelectableServiceType).ToList
                 ElseIf ScheduleOwnerType = XperiosEnums.ScheduleOwnerTypeEnum.Contact Then
+                    Return LKList.Where(Function(a As ILKServiceTypeViewModel) a.IsTeacherServiceType).ToList
                 ElseIf ScheduleOwnerType = XperiosEnums.ScheduleOwnerTypeEnum.Room Then
                     Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.OtherNonTuition).ToList
                 ElseIf ScheduleOwnerType = XperiosEnums.ScheduleOwnerTypeEnum.Other Then
                     Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Venue).ToList
                 Else
+                    Return LKList.Where(Function(a As ILKServiceTypeViewModel) a.IsCalendarServiceType).ToList
                 End If
         End Select
         Return MyBase.FilterLookup(LKName, LKList)

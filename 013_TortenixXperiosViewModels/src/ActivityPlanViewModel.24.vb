@@ -159,4 +159,26 @@ Partial Public Class ActivityPlanViewModel
 
     End Function
 
+    ''' <summary>
+    ''' The academic year the plan belongs to, by its start date: the year in which that academic
+    ''' year starts (the configuration's StartAcademicYearMonth).
+    ''' </summary>
+    Public ReadOnly Property Academic_Year_No As Integer
+        Get
+            Dim StartMonth As Integer = If(XperiosViewModel.CurrentConfiguration?.StartAcademicYearMonth, 1)
+            If StartMonth < 1 OrElse StartMonth > 12 Then StartMonth = 1
+            Return If(StartDate.Month >= StartMonth, StartDate.Year, StartDate.Year - 1)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' True for a plan whose service type is not tuition; Nothing while the plan has no service type.
+    ''' </summary>
+    Public ReadOnly Property ActivityPlanType_NonTuitionActivity As Boolean?
+        Get
+            If ServiceType_ServiceTypeLK Is Nothing Then Return Nothing
+            Return Not ServiceTypeModel.IsTuitionServiceType(CType(ServiceType_ServiceTypeCategory, ServiceTypeModel.ServiceTypeCategoryEnum))
+        End Get
+    End Property
+
 End Class

@@ -154,4 +154,23 @@ Partial Public Class ActivityPlanViewModelCollection
 
 #End Region
 
+    ''' <summary>
+    ''' An email written from a card that shows its schedule is about that schedule: unless the
+    ''' user has already written one, it takes a subject and a body listing the activities shown,
+    ''' each with its dates.
+    ''' </summary>
+    Public Sub DefineScheduleEmail(CommunicationsViewModel As CommunicationsViewModel)
+        If CommunicationsViewModel Is Nothing Then Return
+        If String.IsNullOrEmpty(CommunicationsViewModel.Subject) Then
+            CommunicationsViewModel.Subject = XperiosLanguage.GetLanguageString("ScheduleEmailSubject", "Schedule")
+        End If
+        If String.IsNullOrEmpty(CommunicationsViewModel.HTMLBody) Then
+            Dim Body As New System.Text.StringBuilder
+            For Each Plan As ActivityPlanViewModel In VmFilteredList
+                Body.AppendFormat("<p>{0}: {1:d}{2}</p>", System.Net.WebUtility.HtmlEncode(Plan.ActivityPlanDsc), Plan.StartDate, If(Plan.EndDate.HasValue, String.Format(" - {0:d}", Plan.EndDate.Value), ""))
+            Next
+            CommunicationsViewModel.HTMLBody = Body.ToString
+        End If
+    End Sub
+
 End Class

@@ -96,11 +96,26 @@ Partial Public Class ExamSessionViewModel
         Dim srcResult As New ServerReplyContext
         Dim lcResult As ServerReplyContext
 
+        ' The product list is requested only when srcResult reports success. Otherwise that reply
+        ' is returned as it is.
+        If srcResult.Success Then
+            lcResult = Await RequestProductList()
+        Else
             lcResult = srcResult
+        End If
 
         Return lcResult
     End Function
 
 #End Region
+
+    ''' <summary>
+    ''' After a save the session's grades, the entries it offers with their fees, are read again
+    ''' from the server.
+    ''' </summary>
+    Private Async Function RequestProductList() As Task(Of ServerReplyContext)
+        If ExamSessionGradeViewModelCollection Is Nothing Then Return New ServerReplyContext
+        Return Await ExamSessionGradeViewModelCollection.GetLookupByExamSessionAsync(ExamSession)
+    End Function
 
 End Class

@@ -99,11 +99,28 @@ Partial Public Class AuditionViewModel
             End If
 
         End If
-        Return ReplyContext
+        ' Related records are saved only when the last list save succeeded. Otherwise its failing
+        ' reply is returned unchanged.
+        Return If(ReplyContext.Success, Await SaveRelatedRecordsAsync(), ReplyContext)
 
     End Function
     Public Overrides Async Function DropExecuteAsync(DropDetail As DropDetail) As Task
 
 
+    End Function
+
+    ''' <summary>
+    ''' The audition's own lists (subjects, genres, time slots, items and exam boards) are written
+    ''' after its applicants, ledger and activities. The first failing list stops the rest and its
+    ''' reply is returned.
+    ''' </summary>
+    Private Async Function SaveRelatedRecordsAsync() As Task(Of ServerReplyContext)
+        Dim ReplyContext As New ServerReplyContext
+        If AuditionSubjectViewModelCollection IsNot Nothing Then ReplyContext = Await AuditionSubjectViewModelCollection.UpdateListAsync(ObjectStateActionEnum.AutosaveRecord)
+        If ReplyContext.Success AndAlso AuditionGenreViewModelCollection IsNot Nothing Then ReplyContext = Await AuditionGenreViewModelCollection.UpdateListAsync(ObjectStateActionEnum.AutosaveRecord)
+        If ReplyContext.Success AndAlso AuditionTimeSlotViewModelCollection IsNot Nothing Then ReplyContext = Await AuditionTimeSlotViewModelCollection.UpdateListAsync(ObjectStateActionEnum.AutosaveRecord)
+        If ReplyContext.Success AndAlso AuditionItemViewModelCollection IsNot Nothing Then ReplyContext = Await AuditionItemViewModelCollection.UpdateListAsync(ObjectStateActionEnum.AutosaveRecord)
+        If ReplyContext.Success AndAlso AuditionExamBoardViewModelCollection IsNot Nothing Then ReplyContext = Await AuditionExamBoardViewModelCollection.UpdateListAsync(ObjectStateActionEnum.AutosaveRecord)
+        Return ReplyContext
     End Function
 End Class

@@ -526,6 +526,7 @@ Partial Public Class CommunicationsViewModel
                 ' The parameter is cast with CType to LKContactViewModel. A parameter of any
                 ' other type throws InvalidCastException when the command runs, while Nothing
                 ' passes through.
+                m_AddContactCommand = CommandFactory.CreateCommandInstance(New Action(Of Object)(Sub(Parameter) AddContactCommandExecute(CType(Parameter, LKContactViewModel))), New Func(Of Object, Boolean)(AddressOf AddContactCommandCanExecute))
             End If
             Return m_AddContactCommand
         End Get
@@ -543,6 +544,7 @@ Partial Public Class CommunicationsViewModel
                 Dim CommandFactory As ICommandFactory = CType(Bootstrapper.Resolve(GetType(ICommandFactory)), ICommandFactory)
                 ' The caching and CType cast work the same way as in AddContactCommand, and
                 ' the parameter must be an LKContactViewModel or Nothing.
+                m_AddContactWorkEmailCommand = CommandFactory.CreateCommandInstance(New Action(Of Object)(Sub(Parameter) AddContactWorkEmailCommandExecute(CType(Parameter, LKContactViewModel))), New Func(Of Object, Boolean)(AddressOf AddContactWorkEmailCommandCanExecute))
             End If
             Return m_AddContactWorkEmailCommand
         End Get
@@ -551,6 +553,41 @@ Partial Public Class CommunicationsViewModel
     Private Function AddContactWorkEmailCommandCanExecute(ByVal arg As Object) As Boolean
         Return True
     End Function
+
+    ''' <summary>
+    ''' The contact picked in the list joins the recipients at its email address.
+    ''' </summary>
+    Private Sub AddContactCommandExecute(LKContactViewModel As LKContactViewModel)
+        If LKContactViewModel IsNot Nothing Then AddContactRecipient(LKContactViewModel, LKContactViewModel.Email)
+    End Sub
+
+    ''' <summary>
+    ''' The contact picked in the list joins the recipients at its work email address.
+    ''' </summary>
+    Private Sub AddContactWorkEmailCommandExecute(LKContactViewModel As LKContactViewModel)
+        If LKContactViewModel IsNot Nothing Then AddContactRecipient(LKContactViewModel, LKContactViewModel.WorkEmail)
+    End Sub
+
+    ''' <summary>
+    ''' An address already among the recipients, or an empty one, is not added again; with more
+    ''' than one recipient the message is written as a list.
+    ''' </summary>
+    Private Sub AddContactRecipient(LKContactViewModel As LKContactViewModel, Email As String)
+        If String.IsNullOrEmpty(Email) OrElse Recipients.Any(Function(r) r.Email = Email) Then Return
+        Recipients.Add(New CommunicationInfoViewModel With {
+                           .ZendevioID = LKContactViewModel.ZendevioContactID,
+                           .ContactID = LKContactViewModel.ID,
+                           .Recipient = LKContactViewModel.ID,
+                           .Email = Email,
+                           .Individual = LKContactViewModel.Individual,
+                           .Title = LKContactViewModel.Title,
+                           .FirstName = LKContactViewModel.FirstName,
+                           .ContactName = If(LKContactViewModel.Individual, LKContactViewModel.LastName, LKContactViewModel.ContactName),
+                           .IsSelected = True,
+                           .ParentCommunicationsViewModel = Me})
+        If Recipients.Count > 1 Then RecipientMode = RecipientModeEnum.List
+        ToolbarCoordinator.RefreshToolbarInline()
+    End Sub
 
 #End Region
 

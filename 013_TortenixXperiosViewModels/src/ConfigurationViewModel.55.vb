@@ -432,7 +432,35 @@ Partial Public Class ConfigurationViewModel
 
         If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
 
+            ' Entering edit mode loads any language that has no ItemModel yet.
+            For Each language As LanguageViewModel In LanguageViewModelCollection.VmList
 
+                If language.ItemModel Is Nothing Then    'This will occur when there are no languages on the server
+                    ' One background task is started per language and is not awaited.
+                    ' ViewModeChanged returns before the items arrive, and InitCallback runs
+                    ' on a thread pool thread.
+                    Task.Run(Async Function()
+                                 InitCallback(True, Await language.GetItem())
+
+                             End Function)
+
+                End If
+
+            Next
+
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Called when a language read on entering edit mode has come back. A failed read is shown;
+    ''' a read language refreshes the language lists of the card when Refresh is set.
+    ''' </summary>
+    Private Sub InitCallback(Refresh As Boolean, Reply As ServerReplyContext)
+        If Reply Is Nothing OrElse Reply.Success = False Then
+            DisplayErrorMessage("Load Language", Reply?.ErrorContext)
+        ElseIf Refresh Then
+            RaisePropertyChanged(NameOf(FilteredSelectedLanguagesList))
+            RaisePropertyChanged(NameOf(LanguageUnallocatedList))
         End If
     End Sub
 

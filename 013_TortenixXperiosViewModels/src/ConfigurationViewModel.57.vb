@@ -50,6 +50,7 @@ Partial Public Class ConfigurationViewModel
 
             GetModules()
 
+            lServerReply = Await GetFeesAndFundingAsync()
 
         End If
 
@@ -66,6 +67,13 @@ Partial Public Class ConfigurationViewModel
 #Region "Before update usercode"
 
 
+    Public Overrides Async Function BeforeUpdateUserCodeAsync() As Task(Of ServerReplyContext)
+
+        HTMLSave = True
+        Dim lServerReply As ServerReplyContext = Await GetHTMLAsync()
+
+        Return lServerReply
+    End Function
 
 #End Region
 
@@ -83,6 +91,17 @@ Partial Public Class ConfigurationViewModel
             XperiosViewModel.CurrentCustomerModel = CustomerViewModel.ItemModel
         End If
 
+        If lServerReply.Success Then
+
+            lServerReply = Await GetFinanceInfoAsync()
+
+            ' A finance reload failure returns at once, skipping the configuration reload, menu
+            ' refresh, language save and cache refresh.
+            If Not lServerReply.Success Then
+                Return lServerReply
+            End If
+
+        End If
 
         If lServerReply.Success Then
 
@@ -205,7 +224,52 @@ Partial Public Class ConfigurationViewModel
             Return lServerReply
         End If
 
+        ' Reached only after every local check passes.
+        Return Await ValidateSettingsAsync()
+    End Function
+
+#End Region
+
+#Region "Card steps"
+
+    ''' <summary>
+    ''' The card's fees and funding settings (funding in use, the fees-applied emails) are shown
+    ''' again once the record and its customer have loaded.
+    ''' </summary>
+    Private Async Function GetFeesAndFundingAsync() As Task(Of ServerReplyContext)
+        RaisePropertyChanged(NameOf(UseFunding))
+        RaisePropertyChanged(NameOf(SendFeesAppliedEmailToIndividuals))
+        RaisePropertyChanged(NameOf(SendFeesAppliedEmailToOrganisation))
+        Return Await Task.FromResult(New ServerReplyContext)
+    End Function
+
+    ''' <summary>
+    ''' With HTMLSave set the card's HTML editors have written their text into the record; the
+    ''' base's steps before an update then run on it.
+    ''' </summary>
+    Private Async Function GetHTMLAsync() As Task(Of ServerReplyContext)
+        Return Await MyBase.BeforeUpdateUserCodeAsync()
+    End Function
+
+    ''' <summary>
+    ''' The customer's finance details (payment and direct debit settings) are read again after a
+    ''' save, so the card shows what the server holds.
+    ''' </summary>
+    Private Async Function GetFinanceInfoAsync() As Task(Of ServerReplyContext)
+        If CustomerViewModel Is Nothing OrElse XperiosViewModel.CurrentCustomerModel Is Nothing Then Return New ServerReplyContext
+        Dim lServerReply = Await CustomerViewModel.GetItemAsync(XperiosViewModel.CurrentCustomerModel.CustomerID, 0)
+        If lServerReply.Success Then
+            RaisePropertyChanged("PaymentInfo_Visible")
+            RaisePropertyChanged("DDMandateFormLink_Visible")
+        End If
         Return lServerReply
+    End Function
+
+    ''' <summary>
+    ''' The settings' own checks, after the card's: the record card base's checks before a save.
+    ''' </summary>
+    Private Async Function ValidateSettingsAsync() As Task(Of ServerReplyContext)
+        Return Await MyBase.OKToSaveAsync()
     End Function
 
 #End Region

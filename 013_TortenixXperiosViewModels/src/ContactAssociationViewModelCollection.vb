@@ -1136,4 +1136,48 @@ Public Class ContactAssociationViewModelCollection
 
 #End Region
 
+#Region "Associations"
+
+    ''' <summary>
+    ''' Called with the association row that becomes the current one.
+    ''' </summary>
+    Public Property SelectedAction As Action(Of ContactAssociationViewModel)
+
+    Public Overrides Sub CurrentListViewModelChanged(Value As ContactAssociationViewModel)
+        MyBase.CurrentListViewModelChanged(Value)
+        If Value IsNot Nothing Then SelectedAction?.Invoke(Value)
+    End Sub
+
+    ''' <summary>
+    ''' Fills the lists the association rows pick from (job roles and personas) once the card is
+    ''' edited, and shows them on the rows: Index names one row, -1 every row. Returns whether
+    ''' the lists loaded.
+    ''' </summary>
+    Public Async Function PopulateContactAssociationViewModelCollectionLists(Index As Integer) As Task(Of Boolean)
+        Dim Loaded As Boolean = Await LoadLookupsAsync()
+        RaisePropertyChanged(NameOf(AvailableJobRoleLK))
+        RaisePropertyChanged(NameOf(AvailablePersonaLK))
+        RaisePropertyChanged(NameOf(AvailableJobRoleLKWithNoneOption))
+        RaisePropertyChanged(NameOf(AvailablePersonaLKWithNoneOption))
+        For Each Row As ContactAssociationViewModel In If(Index < 0, VmList.ToList, VmList.Skip(Index).Take(1).ToList)
+            Row.RaisePropertyChanged("")
+        Next
+        Return Loaded
+    End Function
+
+    ''' <summary>
+    ''' A new association, built off the list, joins it as an added row of this contact; the
+    ''' contact's save writes it.
+    ''' </summary>
+    Public Async Function AddAssociationAsync(ContactAssociationViewModel As ContactAssociationViewModel) As Task
+        If ContactAssociationViewModel.ContactAssociation = Guid.Empty Then ContactAssociationViewModel.ContactAssociation = Guid.NewGuid
+        ContactAssociationViewModel.Attached = True
+        VmList.Add(ContactAssociationViewModel)
+        Await ContactAssociationViewModel.EnsureContactID_ContactLKLoadedAsync()
+        Await ContactAssociationViewModel.EnsureChildContactID_ContactLKLoadedAsync()
+        RefreshCollectionList(ContactAssociationViewModel)
+    End Function
+
+#End Region
+
 End Class

@@ -147,12 +147,28 @@ Partial Public Class ContactViewModel
             End If
         End If
 
-        Return srm
+        'RFC25876 Zendevio integration
+        Dim smrZendevio = Await Me.ValidateZendevioIntegrationAsync
+        ' Earlier successful replies, such as the contract result, are discarded. The caller gets
+        ' only the integration check's reply.
+        Return smrZendevio
 
     End Function
 
 
 #End Region
 
+
+    ''' <summary>
+    ''' A contact that is linked to Zendevio (messaging, groups, directory) is reached there by its
+    ''' email address, so a linked contact cannot be saved without one.
+    ''' </summary>
+    Private Async Function ValidateZendevioIntegrationAsync() As Task(Of ServerReplyContext)
+        Dim srm As New ServerReplyContext
+        If ZendevioContactID.HasValue AndAlso String.IsNullOrWhiteSpace(Email) Then
+            srm.SetError(XperiosLanguage.GetLanguageString("ValidateZendevio", "Validate Zendevio"), XperiosLanguage.GetLanguageString("ZendevioEmailQuestion", "This contact is linked to Zendevio and needs an email address."), "")
+        End If
+        Return Await Task.FromResult(srm)
+    End Function
 
 End Class

@@ -229,6 +229,7 @@ Partial Public Class ContactViewModel
                     .ChildContactID = ID
                   }
                   ContactAssociationViewModel = New ContactAssociationViewModel(ContactAssociationViewModelCollection, False, New ContactAssociationModel, New LKContactAssociationViewModel With {.LKContactAssociationModel = LKModel}, False) With {.ChildContactID = ID}
+                  LKContactViewModelCollection.SelectedAction = AddressOf SelectedLKAction
                 Else
                   LKContactViewModelCollection.IncludeIndividuals = True
                   LKContactViewModelCollection.IncludeOrganisations = False
@@ -236,6 +237,7 @@ Partial Public Class ContactViewModel
                     .ContactID = ID
                   }
                   ContactAssociationViewModel = New ContactAssociationViewModel(ContactAssociationViewModelCollection, False, New ContactAssociationModel, New LKContactAssociationViewModel With {.LKContactAssociationModel = LKModel}, False) With {.ContactID = ID}
+                  LKContactViewModelCollection.SelectedAction = AddressOf SelectedLKAction
                 End If
                 Await ContactAssociationViewModelCollection.LoadLookupsAsync
                 ToolbarCoordinator.RefreshToolbarInline()
@@ -264,6 +266,7 @@ Partial Public Class ContactViewModel
                 End If
                 ' This only marks the contact as modified and returns to edit mode. The caller
                 ' must still save the record.
+                Await ContactAssociationViewModelCollection.AddAssociationAsync(ContactAssociationViewModel)
                 Modified = True
                 ContactDisplayMode = ContactDisplayModeEnum.EditMode
                 SelectedSubTabIndex = 0
@@ -407,4 +410,17 @@ Partial Public Class ContactViewModel
         End Select
     End Select
   End Function
+  ''' <summary>
+  ''' The contact picked in the association lookup becomes the other side of the new association:
+  ''' the organisation for an individual, the individual for an organisation.
+  ''' </summary>
+  Private Sub SelectedLKAction(LKContactViewModel As LKContactViewModel)
+    If ContactAssociationViewModel Is Nothing OrElse LKContactViewModel Is Nothing Then Return
+    If Individual Then
+      ContactAssociationViewModel.ContactID = LKContactViewModel.ID
+    Else
+      ContactAssociationViewModel.ChildContactID = LKContactViewModel.ID
+    End If
+    ToolbarCoordinator.RefreshToolbarInline()
+  End Sub
 End Class

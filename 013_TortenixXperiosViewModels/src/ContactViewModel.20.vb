@@ -108,6 +108,15 @@ Partial Public Class ContactViewModel
 
                 CommunicationsViewModel.ToolbarCoordinator.RefreshToolbarInline()
 
+                ' Only the first parent view that is on its schedule view defines the schedule
+                ' email, checked in the order centre, school, teacher.
+                If CentreViewModel IsNot Nothing AndAlso CentreViewModel.IsParentOnScheduleView Then
+                    CentreViewModel.ActivityPlanViewModelCollection.DefineScheduleEmail(CommunicationsViewModel)
+                ElseIf SchoolViewModel IsNot Nothing AndAlso SchoolViewModel.IsParentOnScheduleView Then
+                    SchoolViewModel.ActivityPlanViewModelCollection.DefineScheduleEmail(CommunicationsViewModel)
+                ElseIf TeacherViewModel IsNot Nothing AndAlso TeacherViewModel.IsParentOnScheduleView Then
+                    TeacherViewModel.ActivityPlanViewModelCollection.DefineScheduleEmail(CommunicationsViewModel)
+                End If
 
 
             Case CommunicationsViewModel.CommunicationModeEnum.SMS
@@ -212,6 +221,13 @@ Partial Public Class ContactViewModel
                 'Load lookups...
                 Await ContactAssociationViewModelCollection.LoadLookupsAsync()
 
+                ' The selection handler is attached only after the lookups finish loading.
+                ContactAssociationViewModelCollection.SelectedAction = AddressOf ResolveAssociatedContactAction
+                If ContactDisplayMode = ContactDisplayModeEnum.EditMode AndAlso ContactAssociationViewModelCollection IsNot Nothing Then
+                    ' This task is not awaited, so profile images can still be loading after
+                    ' this method returns. It is only started in edit mode.
+                    Task.Run(AddressOf ResolveAssociatedProfileImageAsync)
+                End If
 
                 ToolbarCoordinator.RequestToolbarRefresh()
 
@@ -239,6 +255,34 @@ Partial Public Class ContactViewModel
 
         Return New ServerReplyContext
 
+    End Function
+
+#End Region
+
+#Region "Associations"
+
+    ''' <summary>
+    ''' The association picked in the list shows its contact: the lookup of the side that is not
+    ''' this contact is read.
+    ''' </summary>
+    Private Async Sub ResolveAssociatedContactAction(ContactAssociationViewModel As ContactAssociationViewModel)
+        If ContactAssociationViewModel Is Nothing Then Return
+        If Individual Then
+            Await ContactAssociationViewModel.EnsureContactID_ContactLKLoadedAsync()
+        Else
+            Await ContactAssociationViewModel.EnsureChildContactID_ContactLKLoadedAsync()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Reads the associated contacts' details (name, email, Zendevio link) of every association row,
+    ''' for the rows shown while the card is edited.
+    ''' </summary>
+    Private Async Function ResolveAssociatedProfileImageAsync() As Task
+        For Each Association As ContactAssociationViewModel In ContactAssociationViewModelCollection.VmList.ToList
+            Await Association.EnsureContactID_ContactLKLoadedAsync()
+            Await Association.EnsureChildContactID_ContactLKLoadedAsync()
+        Next
     End Function
 
 #End Region

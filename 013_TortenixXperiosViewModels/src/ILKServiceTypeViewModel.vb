@@ -119,4 +119,11 @@ Public Interface ILKServiceTypeViewModel
     ReadOnly Property InvoiceFrom As Date?
     ReadOnly Property ProgressActivitiesToNewActivityPlan As Boolean
     ReadOnly Property ProgressWhenNoSchool As Boolean
+    ''' <summary>
+    ''' Whether the service type may be picked for a new plan at all, for a teacher's plans, and
+    ''' for plans on a calendar of any other owner.
+    ''' </summary>
+    ReadOnly Property IsSelectableServiceType As Boolean
+    ReadOnly Property IsTeacherServiceType As Boolean
+    ReadOnly Property IsCalendarServiceType As Boolean
 End Interface

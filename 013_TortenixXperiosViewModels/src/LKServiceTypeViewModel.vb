@@ -3461,4 +3461,34 @@ Public Class LKServiceTypeViewModel
         Return New ServerReplyContext
     End Function
 
+    ''' <summary>
+    ''' A service type that is not archived may be picked for a new plan.
+    ''' </summary>
+    Public ReadOnly Property IsSelectableServiceType As Boolean Implements ILKServiceTypeViewModel.IsSelectableServiceType
+        Get
+            Return Not Archive
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' A teacher's plans are the services a teacher gives: tuition of any kind and allowances.
+    ''' </summary>
+    Public ReadOnly Property IsTeacherServiceType As Boolean Implements ILKServiceTypeViewModel.IsTeacherServiceType
+        Get
+            Dim Category = CType(ServiceTypeCategory, ServiceTypeModel.ServiceTypeCategoryEnum)
+            Return IsSelectableServiceType AndAlso (ServiceTypeModel.IsTuitionServiceType(Category) OrElse ServiceTypeModel.IsSingleTeacherServiceType(Category))
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Plans on a calendar are services given at a time: every category but the hire and
+    ''' purchase of resources.
+    ''' </summary>
+    Public ReadOnly Property IsCalendarServiceType As Boolean Implements ILKServiceTypeViewModel.IsCalendarServiceType
+        Get
+            Dim Category = CType(ServiceTypeCategory, ServiceTypeModel.ServiceTypeCategoryEnum)
+            Return IsSelectableServiceType AndAlso Not (ServiceTypeModel.IsResourceHireServiceType(Category) OrElse ServiceTypeModel.IsResourcePurchasesServiceType(Category))
+        End Get
+    End Property
+
 End Class

@@ -106,6 +106,7 @@ Public Class ConfigurationModel
     AllowTeachersToAlterScheduleTimes = False
     AllowTeachersToAlterScheduleDurations = False
     AllowTeachersToCreateActivities = False
+    SplitTuitionAndActivityPlans = False
     AllowTeachersToCancelApplications = False
     AllowTeachersToSendEmails = False
     AllowNotCurrentlyAtSchool = False
@@ -563,6 +564,8 @@ Public Class ConfigurationModel
   <DataMember()> Public Property AllowTeachersToAlterScheduleTimes As Boolean
   <DataMember()> Public Property AllowTeachersToAlterScheduleDurations As Boolean
   <DataMember()> Public Property AllowTeachersToCreateActivities As Boolean
+  ''' <summary>Activity plans that are not tuition are listed apart from the tuition plans.</summary>
+  <DataMember()> Public Property SplitTuitionAndActivityPlans As Boolean
   <DataMember()> Public Property AllowTeachersToCancelApplications As Boolean
   <DataMember()> Public Property AllowTeachersToSendEmails As Boolean
   <DataMember()> Public Property AllowNotCurrentlyAtSchool As Boolean
