@@ -398,6 +398,12 @@ Public Class Configuration_SelectSummaryModel
     Public Property StartAcademicYearMonth As Integer
 
     ''' <summary>
+    ''' Activity plans that are not tuition are listed apart from the tuition plans.
+    ''' </summary>
+    <DataMember>
+    Public Property SplitTuitionAndActivityPlans As Boolean
+
+    ''' <summary>
     ''' Start School Age Property
     ''' </summary>
     <DataMember>
@@ -717,6 +723,7 @@ Public Class Configuration_SelectSummaryModel
         SLASignRequestSubject = ""
         StandardInvoiceHeading = ""
         StartAcademicYearMonth = 0
+        SplitTuitionAndActivityPlans = False
         StartSchoolAge = 0
         ' StartSchoolYearMonth is a Byte while the other month fields are Integer. Reading it
         ' into an Integer widens without loss, but the reverse needs CByte and throws above
