@@ -1562,24 +1562,18 @@ Partial Public Class UserAccountViewModel
             Case NameOf(ReadEmail)
                 ' If the read email property changes, we need to re-determine the email access string
                 RaisePropertyChanged(NameOf(EmailAccess))
-                ' No save is made while the object is NotLoaded, so values set during loading do
-                ' not write back to the database.
-                If ObjectState <> DataEnums.ObjectStateEnum.NotLoaded Then
                     ' This is a thread-pool task that is not awaited, so the setter returns before
                     ' the save finishes. The reply from SaveUserAccountAsync is not read here. The
                     ' lambda reads ItemModel when it runs, not when it is queued.
                     Threading.Tasks.Task.Run(Async Function()
                                                  Await DatabaseManagerViewModel.SaveUserAccountAsync(ItemModel)
                                              End Function)
-                End If
             Case NameOf(SendEmail)
                 ' If the send email property changes, we need to re-determine the email access string
                 RaisePropertyChanged(NameOf(EmailAccess))
-                If ObjectState <> DataEnums.ObjectStateEnum.NotLoaded Then
                     Threading.Tasks.Task.Run(Async Function()
                                                  Await DatabaseManagerViewModel.SaveUserAccountAsync(ItemModel)
                                              End Function)
-                End If
             Case NameOf(Expires)
                 ' If the expires property changes, we need to reconsider whether or not the account has expired
                 RaisePropertyChanged(NameOf(StatusIcon_Visible))
@@ -1730,15 +1724,5 @@ Partial Public Class UserAccountViewModel
 #End Region
 
 #End Region
-
-    ''' <summary>
-    ''' The state of the account's record: NotLoaded until its model has been read.
-    ''' </summary>
-    Public ReadOnly Property ObjectState As DataEnums.ObjectStateEnum
-        Get
-            If ItemModel Is Nothing Then Return DataEnums.ObjectStateEnum.NotLoaded
-            Return ItemModel.ObjectState
-        End Get
-    End Property
 
 End Class

@@ -54,10 +54,6 @@ Public Class DataEnums
         ''' in ObjectStateActionEnum.
         ''' </summary>
         Deleted = 4
-        ''' <summary>
-        ''' A view model whose record has not been read yet.
-        ''' </summary>
-        NotLoaded = 8
         ' Callers' spellings of Deleted: rows still in this state after AcceptAllChanges are
         ' dropped from the list.
         DeletedEnum = Deleted
