@@ -61,26 +61,57 @@ Partial Public Class TuitionApplicantViewModel
 #Region "Accessor method"
 
     ''' <summary>
-    ''' The application this one was transferred from. Reading it never waits: a missing or stale
-    ''' lookup starts GetTransferedFrom_TuitionApplicantLKAsync (.54) and returns what is cached.
+    ''' Reading this property never waits for the database. It returns whatever is in the field
+    ''' right now, so the first read after TransferedFrom changes gives Nothing or the previous
+    ''' application. Code that needs the loaded value should await
+    ''' EnsureTransferedFrom_TuitionApplicantLKLoadedAsync before reading.
     ''' </summary>
     Public Property TransferedFrom_TuitionApplicantLK() As LKTuitionApplicantViewModel
         Get
             If TransferedFrom IsNot Nothing Then
                 If m_TransferedFrom_TuitionApplicantLK Is Nothing OrElse m_TransferedFrom_TuitionApplicantLK.ID <> TransferedFrom Then
-                    Task.Run(Function() GetTransferedFrom_TuitionApplicantLKAsync())
+                    ' The background load is started and not awaited, so the Return below runs
+                    ' before it finishes. Each read while the field is missing or holds a
+                    ' different ID schedules another load, so several reads in a row can run
+                    ' several loads at once.
+                    Task.Run(Async Function()
+                                 ' TransferedFrom and the field are checked again because they
+                                 ' may have changed between scheduling the task and the task
+                                 ' running.
+                                 If TransferedFrom IsNot Nothing Then
+                                     If m_TransferedFrom_TuitionApplicantLK Is Nothing OrElse m_TransferedFrom_TuitionApplicantLK.ID <> TransferedFrom.Value Then
+
+                                         ' The application is read by its ID through the program's own lookup
+                                         ' of this field (.54), which sets the field and raises its change.
+                                         Await GetTransferedFrom_TuitionApplicantLKAsync()
+
+                                     End If
+                                 Else
+                                     ' Clears the field if TransferedFrom became Nothing
+                                     ' before the task ran.
+                                     m_TransferedFrom_TuitionApplicantLK = Nothing
+                                 End If
+                             End Function)
                 End If
+
             Else
+                ' With no TransferedFrom, any stale lookup is dropped so the dependent
+                ' properties return Nothing.
                 m_TransferedFrom_TuitionApplicantLK = Nothing
             End If
 
             Return m_TransferedFrom_TuitionApplicantLK
         End Get
         Set(value As LKTuitionApplicantViewModel)
+            ' Assigning Nothing clears only the cached lookup and leaves TransferedFrom
+            ' unchanged. Only an application with a different ID updates TransferedFrom and
+            ' sets a modified flag.
             m_TransferedFrom_TuitionApplicantLK = value
             If m_TransferedFrom_TuitionApplicantLK IsNot Nothing Then
                 If TransferedFrom Is Nothing OrElse TransferedFrom <> m_TransferedFrom_TuitionApplicantLK.ID Then
                     TransferedFrom = m_TransferedFrom_TuitionApplicantLK.ID
+                    ' A row attached to a collection marks the collection as modified rather
+                    ' than itself. A detached row marks itself.
                     If Me.Attached Then
                         Me.ParentCollection.Modified = True
                     Else
