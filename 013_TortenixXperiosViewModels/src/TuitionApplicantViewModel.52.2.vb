@@ -113,9 +113,35 @@ Partial Public Class TuitionApplicantViewModel
 
 
     Public Async Function LoadTuitionApplicantRemissionEvidenceAsync() As Task(Of ServerReplyContext)
-        ' The evidence collection loads once, through EnsureRemissionEvidenceLoadedAsync.
-        Return Await EnsureRemissionEvidenceLoadedAsync()
+        If EvidenceRequired Then
+            Dim LoadResponse = Await TuitionApplicantRemission_TuitionApplicantModel_LookupContact_EvidenceViewModel.LoadEvidenceAsync(New LoadEvidenceRequest() With {.Context = TuitionApplicantRemission_TuitionApplicantModel_LookupContact_EvidenceViewModel.EvidenceContext})
+            Return LoadResponse.ServerResponse
+        End If
+        Return New ServerReplyContext(ServerReplyMessage.Class_ActionSuccessful)
     End Function
+
+    ''' <summary>
+    ''' Evidence is asked for when the application's remission requests it.
+    ''' </summary>
+    Public ReadOnly Property EvidenceRequired As Boolean
+        Get
+            Return Remission_RequestEvidence
+        End Get
+    End Property
+
+    Private m_TuitionApplicantRemission_TuitionApplicantModel_LookupContact_EvidenceViewModel As TuitionApplicantRemissionEvidenceViewModel
+
+    ''' <summary>
+    ''' The remission evidence of this application (its evidence list loads through it).
+    ''' </summary>
+    Public ReadOnly Property TuitionApplicantRemission_TuitionApplicantModel_LookupContact_EvidenceViewModel As TuitionApplicantRemissionEvidenceViewModel
+        Get
+            If m_TuitionApplicantRemission_TuitionApplicantModel_LookupContact_EvidenceViewModel Is Nothing Then
+                m_TuitionApplicantRemission_TuitionApplicantModel_LookupContact_EvidenceViewModel = New TuitionApplicantRemissionEvidenceViewModel(Me)
+            End If
+            Return m_TuitionApplicantRemission_TuitionApplicantModel_LookupContact_EvidenceViewModel
+        End Get
+    End Property
 
     ''' <summary>
     ''' Without a new start date this readies the edit (the allowed start window and the pupil's

@@ -28,6 +28,13 @@ Public Class ServerReplyContext
     End Sub
 
     ''' <summary>
+    ''' A reply that reports the given message's outcome (Class_ActionSuccessful: success).
+    ''' </summary>
+    Public Sub New(Message As ServerReplyMessage)
+        Me.New(Message = ServerReplyMessage.Class_ActionSuccessful)
+    End Sub
+
+    ''' <summary>
     ''' A new reply that reports success.
     ''' </summary>
     Public Shared ReadOnly Property Successful As ServerReplyContext
