@@ -131,13 +131,23 @@ Partial Public Class ExamSessionApplicantViewModel
 #Region "LK Lookups"
 
     ''' <summary>
-    ''' Loads the grade lookup for ExamSessionGrade. Does nothing when no grade is selected; on
-    ''' failure the cached lookup stays as it was. The caller is not told which happened.
+    ''' Loads the grade lookup for ExamSessionGrade (nothing when no grade is selected; on failure
+    ''' the cached lookup stays as it was). Then it does nothing when the applicant has no grade
+    ''' lookup, and otherwise waits for that lookup's own lookups to load. The caller is not told
+    ''' which of these happened.
     ''' </summary>
     Public Async Function EnsureExamSessionGrade_ExamSessionGradeLKLoadedAsync() As Task
-        If Me.ExamSessionGrade = Guid.Empty Then Return
-        Dim Response = Await (New ExamSessionGradeProxy).ExamSessionGradeLookupItemAsync(Me.ExamSessionGrade)
-        If Response.Success = True Then ExamSessionGrade_ExamSessionGradeLK = New LKExamSessionGradeViewModel With {.LKExamSessionGradeModel = Response.Model}
+        If Me.ExamSessionGrade <> Guid.Empty Then
+            Dim Response = Await (New ExamSessionGradeProxy).ExamSessionGradeLookupItemAsync(Me.ExamSessionGrade)
+            If Response.Success = True Then ExamSessionGrade_ExamSessionGradeLK = New LKExamSessionGradeViewModel With {.LKExamSessionGradeModel = Response.Model}
+        End If
+        ' The lookup is read from its field: the property's getter starts this very method.
+        Dim LkData As LKExamSessionGradeViewModel = Me.m_ExamSessionGrade_ExamSessionGradeLK
+        If LkData Is Nothing Then
+            Return
+        Else
+            Await LkData.EnsureAllLookupsLoadedAsync()
+        End If
     End Function
 
 #End Region
@@ -435,12 +445,21 @@ Partial Public Class ExamSessionApplicantViewModel
 #Region "LK Lookups"
 
     ''' <summary>
-    ''' Like the grade version, it returns without loading anything when no time slot is booked.
+    ''' Like the grade version, it loads nothing when no time slot is booked, and returns without
+    ''' waiting when there is no time slot lookup.
     ''' </summary>
     Public Async Function EnsureExamSessionTimeSlot_ExamSessionTimeSlotLKLoadedAsync() As Task
-        If Me.ExamSessionTimeSlot Is Nothing Then Return
-        Dim Response = Await (New ExamSessionTimeSlotProxy).ExamSessionTimeSlotLookupItemAsync(Me.ExamSessionTimeSlot.Value)
-        If Response.Success = True Then ExamSessionTimeSlot_ExamSessionTimeSlotLK = New LKExamSessionTimeSlotViewModel With {.LKExamSessionTimeSlotModel = Response.Model}
+        If Me.ExamSessionTimeSlot IsNot Nothing Then
+            Dim Response = Await (New ExamSessionTimeSlotProxy).ExamSessionTimeSlotLookupItemAsync(Me.ExamSessionTimeSlot.Value)
+            If Response.Success = True Then ExamSessionTimeSlot_ExamSessionTimeSlotLK = New LKExamSessionTimeSlotViewModel With {.LKExamSessionTimeSlotModel = Response.Model}
+        End If
+        ' Read from its field, as for the grade: the property's getter starts this method.
+        Dim LkData As LKExamSessionTimeSlotViewModel = Me.m_ExamSessionTimeSlot_ExamSessionTimeSlotLK
+        If LkData Is Nothing Then
+            Return
+        Else
+            Await LkData.EnsureAllLookupsLoadedAsync()
+        End If
     End Function
 
 #End Region

@@ -5,18 +5,6 @@ Imports Tortenix.Xperios.Models
 Partial Public Class ExamSessionApplicantViewModel
 
   ''' <summary>
-  ''' Loads through the parent collection only when HasValidItem is False; otherwise it returns an
-  ''' empty reply without a server call. ItemModel must be set, since its ID is read.
-  ''' </summary>
-  Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-    If Me.HasValidItem = False Then
-      Return Await Me.ParentCollection.GetItemAsync(Me.ItemModel.ExamSessionApplicant)
-    Else
-      Return New ServerReplyContext()
-    End If
-  End Function
-
-  ''' <summary>
   ''' ItemModel is reset before the parent collection fetches by ItemModel.ID; the mask is passed on
   ''' unchanged and is 0 by default.
   ''' </summary>

@@ -317,12 +317,26 @@ Partial Public Class ExamSessionApplicantViewModel
     Me.InitialiseViewModel()
   End Sub
   ''' <summary>
-  ''' Loads the applicant's record when it is not held yet, as the other activity view models do.
+  ''' Loads only when HasValidItem is False; otherwise it returns an empty reply without a server
+  ''' call. The load is this view model's own, by the applicant's key: ItemModel is not held yet,
+  ''' and the parent collection's GetItemAsync would put a new view model in place of its list.
   ''' </summary>
   Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-    If Me.ItemModel IsNot Nothing Then Return New ServerReplyContext()
-    Return Await GetItemAsync(ExamSessionApplicant)
+    If Me.HasValidItem = False Then
+      Return Await Me.GetItemAsync(Me.ExamSessionApplicant)
+    Else
+      Return New ServerReplyContext()
+    End If
   End Function
+
+  ''' <summary>
+  ''' True once the applicant's record (ItemModel) is held.
+  ''' </summary>
+  Public ReadOnly Property HasValidItem As Boolean
+    Get
+      Return Me.ItemModel IsNot Nothing
+    End Get
+  End Property
 
   Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
     Return Await GetItemAsync(ExamSessionApplicant, IncludeDependantsMask)

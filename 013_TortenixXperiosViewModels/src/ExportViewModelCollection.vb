@@ -220,6 +220,46 @@ Public Class ExportViewModelCollection
 
     End Function
 
+    ''' <summary>
+    ''' Loads the export definitions of an export query (QueryType 7) into this list, each with
+    ''' its full record: those the predicate picks or, with an empty predicate, the one with
+    ''' ExportID. A query of another type runs no export, so the list stays empty. The reply
+    ''' carries the models loaded.
+    ''' </summary>
+    Public Async Function LoadExportModels(Predicate As String, ExportID As Guid, QueryType As Integer) As Task(Of ServerModelListReplyContext(Of ExportModel))
+        Dim ListReply As New ServerModelListReplyContext(Of ExportModel) With {.ModelList = New List(Of ExportModel)}
+        VmList.Clear()
+        If QueryType <> 7 Then Return ListReply
+
+        Using DataProxy As New ExportProxy(Me.UseMaster, False)
+            Dim ExportIDs As New List(Of Guid)
+            If Predicate = "" Then
+                ExportIDs.Add(ExportID)
+            Else
+                Dim LKModelListReply = Await DataProxy.ExportLookupAsync(Predicate)
+                If Not LKModelListReply.Success Then
+                    ListReply.SetError(LKModelListReply.ErrorContext, "")
+                    Return ListReply
+                End If
+                ExportIDs.AddRange(LKModelListReply.ModelList.Select(Function(x) x.ExportID))
+            End If
+
+            For Each ID In ExportIDs
+                Dim ModelReply = Await DataProxy.GetExportModelAsync(ID)
+                If Not ModelReply.Success Then
+                    ListReply.SetError(ModelReply.ErrorContext, "")
+                    Return ListReply
+                End If
+                If ModelReply.Model Is Nothing Then Continue For
+                ListReply.ModelList.Add(ModelReply.Model)
+                Dim DataLoadReply = Await New ExportViewModel(Me, True, ModelReply.Model, Nothing, False).InitialiseDataloadAsync()
+            Next
+        End Using
+
+        RefreshCollectionList()
+        Return ListReply
+    End Function
+
     Public Async Function GetLookupByQueryIDAsync(QueryID As Guid,
                                                   Optional ClearList As Boolean = True) As Task(Of ServerReplyContext)
 

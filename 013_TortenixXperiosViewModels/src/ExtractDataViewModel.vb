@@ -568,6 +568,10 @@ Public Class ExtractDataViewModel
             Case "ColumnChooser"
                 ColumnChooserVisible = Not ColumnChooserVisible
                 Return New CommandReplyContext(True)
+            Case "CopyAPIQuery"
+                Dim LKModel As LKQueryViewModel = LKQueryViewModelCollection.CurrentLKModel
+                ClipboardSave(LKModel.APIQuery)
+                Return New CommandReplyContext(True)
             Case Else
                 ' Communication commands are tried first. Anything they do not handle falls
                 ' through to the base class.
@@ -718,6 +722,11 @@ Public Class ExtractDataViewModel
     End Function
 
     Private Async Function CreateExportTextAsync() As Task
+        Dim CRC As ServerModelListReplyContext(Of ExportModel)
+        If CurrentLKModel.QueryType = 7 AndAlso CurrentLKModel.ExportID.HasValue Then
+            Dim ExportVMC As New ExportViewModelCollection(RootViewModel, Me)
+            CRC = Await ExportVMC.LoadExportModels("", CType(CurrentLKModel.ExportID, Guid), 7)
+        End If
         ' Every row of the read table is exported in table order, so the grid's filter does not
         ' apply here. SendMessageAsync differs in this.
         Dim ExportDataRows = ExtractedDataTable.Rows.Cast(Of DataRow).ToList()

@@ -320,6 +320,14 @@ Public Class LKExamSessionTimeSlotViewModel
         Return (New ServerReplyContext())
     End Function
 
+    ''' <summary>
+    ''' A time slot lookup holds no lookups beyond its own row, so this waits for that row's model
+    ''' (fetched only when none is held yet).
+    ''' </summary>
+    Public Async Function EnsureAllLookupsLoadedAsync() As Task
+        Await EnsureItemLoadedAsync(ID)
+    End Function
+
 #End Region
 
 End Class

@@ -875,6 +875,30 @@ Public Class LKQueryViewModel
     '==========
     Public Property ServerType As LKQueryViewModel.ServerTypeEnum
     '==========
+    ''' <summary>
+    ''' The export definition an export query (type 7) runs; Nothing without a model.
+    ''' </summary>
+    Public ReadOnly Property ExportID As Guid?
+        Get
+            If Bootstrapper.IsDesignMode = True OrElse LKQueryModel Is Nothing Then
+                Return Nothing
+            End If
+            Return LKQueryModel.ExportID
+        End Get
+    End Property
+    '==========
+    ''' <summary>
+    ''' The URL of the API version of this query, as the query's record holds it.
+    ''' </summary>
+    Public ReadOnly Property APIQuery As String
+        Get
+            If Bootstrapper.IsDesignMode = True OrElse LKQueryModel Is Nothing Then
+                Return ""
+            End If
+            Return LKQueryModel.APIQuery
+        End Get
+    End Property
+    '==========
     Public ReadOnly Property APIQuery_Label As String
         Get
             ' These two texts are fixed English strings that bypass both UserGetLabelDsc and the

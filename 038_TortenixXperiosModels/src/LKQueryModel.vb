@@ -50,6 +50,14 @@ Public Class LKQueryModel : Inherits BaseModel
 	''' </summary>
 	<DataMember> Public Property QuerySubSection As String
 	''' <summary>
+	'''The export definition an export query (type 7) runs, if any
+	''' </summary>
+	<DataMember> Public Property ExportID As Guid?
+	''' <summary>
+	'''The URL of the API version of this query
+	''' </summary>
+	<DataMember> Public Property APIQuery As String
+	''' <summary>
 	'''Current archive state
 	''' </summary>
 	Public Property Archive As Boolean Implements ILKRowBaseModel.Archive
