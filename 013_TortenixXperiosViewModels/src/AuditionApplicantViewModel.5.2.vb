@@ -784,9 +784,19 @@ Partial Public Class AuditionApplicantViewModel
   ''' loaded.
   ''' </summary>
   Public Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
-    ' A loaded debtor whose ID no longer matches Debtor counts as stale and is loaded again, so a
-    ' change of debtor is picked up on the next call.
+    ' AndAlso stops the ID being read when no debtor is loaded. A loaded debtor whose ID no
+    ' longer matches Debtor counts as stale and is loaded again, so a change of debtor is picked
+    ' up on the next call. The lookup is read from its field: the property's getter starts this
+    ' method.
     If Me.m_Debtor_DebtorLK IsNot Nothing AndAlso Me.m_Debtor_DebtorLK.ID = Me.Debtor Then Return
+    Await LoadPupilDebtorAsync()
+  End Function
+
+  ''' <summary>
+  ''' Reads the debtor behind Debtor into the lookup; a failed read is shown and leaves the lookup
+  ''' as it was.
+  ''' </summary>
+  Private Async Function LoadPupilDebtorAsync() As Task
     Dim Reply As ServerLKModelReplyContext(Of LKDebtorModel) = Await New DebtorProxy(Me.UseMaster, False).DebtorLookupItemAsync(CType(Me.Debtor, Guid))
     If Not Reply.Success Then
       DisplayErrorMessage("Lookup Debtor", Reply.ErrorContext, Nothing)

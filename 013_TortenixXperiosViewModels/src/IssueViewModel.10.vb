@@ -49,6 +49,12 @@ Partial Public Class IssueViewModel
         Await EnsureItemLoadedAsync()
 
         'Modify the main record within this viewmodel
+        ItemModel.Description = Description
+        ItemModel.ModelNumber = ModelNumber
+        ItemModel.HoursDiscussed = HoursDiscussed
+        ItemModel.SerialNumber = SerialNumber
+        ItemModel.IssueFor = IssueFor
+        ItemModel.EditReason = EditReason
         ' The edit selections that EditIssue filled are written back; the member selection has
         ' already set AllocatedToContactID.
         IssueClassification = SelectedIssueClassificationLK?.ID

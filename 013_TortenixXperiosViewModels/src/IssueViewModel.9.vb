@@ -44,6 +44,15 @@ Partial Public Class IssueViewModel
     ''' </summary>
     Public Property EditReason As String = ""
 
+    ''' <summary>
+    ''' The details given in the edit panel; ConfirmEdit writes them onto the issue's record.
+    ''' </summary>
+    Public Property Description As String = ""
+    Public Property ModelNumber As String = ""
+    Public Property HoursDiscussed As Decimal = 0
+    Public Property SerialNumber As String = ""
+    Public Property IssueFor As String = ""
+
     Public Property SelectedIssueClassificationLK As LKIssueClassificationViewModel
         Get
             Return m_SelectedIssueClassificationLK

@@ -155,6 +155,23 @@ Public Class IssueModel
     <DataMember>
     Public Property Archive As Boolean = False
 
+    ''' <summary>
+    ''' The details given when the issue is edited: its description, the model and serial number
+    ''' of what it concerns, the hours discussed, who it is for, and the reason for the edit.
+    ''' </summary>
+    <DataMember>
+    Public Property Description As String = ""
+    <DataMember>
+    Public Property ModelNumber As String = ""
+    <DataMember>
+    Public Property HoursDiscussed As Decimal = 0
+    <DataMember>
+    Public Property SerialNumber As String = ""
+    <DataMember>
+    Public Property IssueFor As String = ""
+    <DataMember>
+    Public Property EditReason As String = ""
+
 
 #End Region
 
