@@ -41,6 +41,12 @@ Partial Public Class EventDelegateViewModel
 
 #End Region
 
+    ''' <summary>
+    ''' Raised with a property's name just before its value is replaced (EventID_EventLK's setter),
+    ''' ahead of the PropertyChanged that follows the change.
+    ''' </summary>
+    Public Event MVVMPropertyChanging(PropertyName As String)
+
     Public Property EventID_EventLK As LKEventViewModel
         Get
             ' When the parent is exactly an EventViewModel (a subclass does not match, because
@@ -83,11 +89,13 @@ Partial Public Class EventDelegateViewModel
         End Get
         Set(ByVal value As LKEventViewModel)
             ' This returns early only when the same non-null instance is assigned again.
-            ' Assigning Nothing always raises the change notice and clears the cached item, but it
+            ' Assigning Nothing always raises both events and clears the cached item, but it
             ' leaves EventID as it is.
             If (value IsNot Nothing) AndAlso (m_EventID_EventLK Is value) Then Return
 
-
+            ' Changing is raised before the field is replaced and Changed after it, so
+            ' listeners see the old value first and then the new one.
+            RaiseEvent MVVMPropertyChanging("EventID_EventLK")
 
             m_EventID_EventLK = value
             ' EventID and the modified flag are touched only when a non-null item carries a
