@@ -75,6 +75,11 @@ Partial Public Class ActivityPlanViewModel
             'mark as deleted
             ActivityPlanYearViewModel.ItemModel.MarkAllAsDeleted()
 
+            ' Only Curriculum and SchoolClub plans have their SLA updated for the deleted year.
+            If Me.ActivityPlanYearViewModelCollection.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Curriculum _
+                 OrElse Me.ActivityPlanYearViewModelCollection.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.SchoolClub Then
+                Await ActivityPlanYearViewModel.ManageSLAChangeAsync(True)
+            End If
 
         Next
 
@@ -145,7 +150,23 @@ Partial Public Class ActivityPlanViewModel
 
     Public Overloads Async Function LoadCurrentYearActivityPlanYearLookupAsync(ByVal LKAcademicYearViewModel As LKAcademicYearViewModel) As Task(Of ServerReplyContext)
 
-        Dim reply = Await Me.ActivityPlanYearViewModelCollection.GetLookupByActivityPlanAcademicYearAsync(Me.ActivityPlan, LKAcademicYearViewModel.ID)
+        Dim reply = Await Me.ParentCollection.CoreWarehouse_LKModelListAsync(LKAcademicYearViewModel, LKModelListEnum.ActivityPlanYear, ApplicationPkg.UserSchoolID, 0, Nothing)
+        If reply.Success Then
+
+            Dim ActivityPlanYearProxy As New ActivityPlanYearProxy
+
+
+            ' Both loads run at the same time. Neither waits for the other to finish.
+            Dim replytm = Await Task.WhenAll(
+                ActivityPlanYearProxy.LoadDiaryRelationalDetailsWithViewModelAsync(Me),
+                Me.ManageLKModelsChangesAsync(DirectCast(reply, ServerLKModelListReplyContext(Of LKActivityPlanYearModel)).ModelList)
+                )
+
+            ' Only the first failed reply from the two tasks is merged into the lookup reply.
+            reply.MergeFromFirstFailedReply(replytm)
+
+
+        End If
 
         Return reply
 
@@ -180,5 +201,27 @@ Partial Public Class ActivityPlanViewModel
             Return Not ServiceTypeModel.IsTuitionServiceType(CType(ServiceType_ServiceTypeCategory, ServiceTypeModel.ServiceTypeCategoryEnum))
         End Get
     End Property
+
+    ''' <summary>
+    ''' Brings the plan's year collection in line with the plan years of LKModelList that belong to
+    ''' this plan: those the collection lacks are added, and years the list no longer holds leave
+    ''' the collection. Years already held keep their view models (and any edits).
+    ''' </summary>
+    Public Async Function ManageLKModelsChangesAsync(LKModelList As List(Of LKActivityPlanYearModel)) As Task(Of ServerReplyContext)
+        Dim PlanYears = LKModelList.Where(Function(x) x.ActivityPlan = Me.ActivityPlan).ToList
+
+        For Each ActivityPlanYearViewModel In Me.ActivityPlanYearViewModelCollection.VmList.Where(Function(x) Not PlanYears.Any(Function(m) m.ActivityPlanYear = x.ActivityPlanYear)).ToList
+            Me.ActivityPlanYearViewModelCollection.VmList.Remove(ActivityPlanYearViewModel)
+        Next
+
+        For Each LKModel In PlanYears
+            If Not Me.ActivityPlanYearViewModelCollection.VmList.Any(Function(x) x.ActivityPlanYear = LKModel.ActivityPlanYear) Then
+                Dim Reply As ServerReplyContext = Await New ActivityPlanYearViewModel(Me.ActivityPlanYearViewModelCollection, True, Nothing, New LKActivityPlanYearViewModel With {.LKActivityPlanYearModel = LKModel}, False).InitialiseDataloadAsync
+                If Not Reply.Success Then Return Reply
+            End If
+        Next
+
+        Return New ServerReplyContext
+    End Function
 
 End Class

@@ -113,4 +113,40 @@ Partial Public Class ActivityPlanViewModelCollection
 
 #End Region
 
+#Region "Lookup Model Lists"
+
+    ''' <summary>
+    ''' The lookup models of one kind for an academic year, as the plans of the list share them:
+    ''' for ActivityPlanYear, the plan years of that academic year, only those of the school's
+    ''' plans when SchoolID is given and of ActivityPlan when given, from Offset on. A failed
+    ''' read is returned as it is.
+    ''' </summary>
+    Public Async Function CoreWarehouse_LKModelListAsync(LKAcademicYearViewModel As LKAcademicYearViewModel, LKModelList As LKModelListEnum, SchoolID As Guid?, Offset As Integer, ActivityPlan As Guid?) As Task(Of ServerReplyContext)
+        Dim Reply As New ServerLKModelListReplyContext(Of LKActivityPlanYearModel)
+
+        Select Case LKModelList
+            Case LKModelListEnum.ActivityPlanYear
+                Using Proxy As New ActivityPlanYearProxy(UseMaster, False)
+                    Reply = Await Proxy.ActivityPlanYearLookupByAcademicYearAsync(LKAcademicYearViewModel.ID)
+                End Using
+                If Not Reply.Success Then Return Reply
+
+                Dim SchoolPlans As List(Of Guid) = Nothing
+                If SchoolID IsNot Nothing Then
+                    Using Proxy As New ActivityPlanProxy(UseMaster, False)
+                        Dim PlanReply = Await Proxy.ActivityPlanLookupBySchoolIDAsync(SchoolID.Value)
+                        If Not PlanReply.Success Then Return PlanReply
+                        SchoolPlans = PlanReply.ModelList.Select(Function(x) x.ActivityPlan).ToList
+                    End Using
+                End If
+
+                Reply.ModelList = Reply.ModelList.Where(Function(x) (ActivityPlan Is Nothing OrElse x.ActivityPlan = ActivityPlan.Value) AndAlso
+                                                            (SchoolPlans Is Nothing OrElse SchoolPlans.Contains(x.ActivityPlan))).Skip(Offset).ToList
+        End Select
+
+        Return Reply
+    End Function
+
+#End Region
+
 End Class

@@ -317,6 +317,29 @@ Partial Public Class ActivityPlanYearViewModel
         OrgTerm6Start = Term6StartDate
     End Sub
 
+    ''' <summary>
+    ''' A change to the sessions a school has agreed to (this year deleted, or changed) sends that
+    ''' school's SLA for the year's academic year back to pending and unsigned, as the RevokeSLA
+    ''' command does, to be released and signed again; it is saved with the plan list's SLAs. A
+    ''' plan with no school, or an unchanged year, leaves the SLAs alone.
+    ''' </summary>
+    Public Async Function ManageSLAChangeAsync(YearDeleted As Boolean) As Task(Of ServerReplyContext)
+        Dim SchoolID As Guid? = ActivityPlanViewModel?.SchoolID
+        If SchoolID Is Nothing OrElse Not (YearDeleted OrElse Modified) Then Return New ServerReplyContext
+
+        Dim Reply = Await ActivityPlanViewModelCollection.LoadSLAsAsync(SchoolID.Value)
+        If Not Reply.Success Then Return Reply
+
+        For Each SLAViewModel In ActivityPlanViewModelCollection.SLAViewModelCollection.VmList.Where(Function(x) x.ContactID = SchoolID.Value AndAlso x.AcademicYear = AcademicYear).ToList
+            Reply = Await SLAViewModel.EnsureItemLoadedAsync()
+            If Not Reply.Success Then Return Reply
+            SLAViewModel.Status = SLAModel.StatusEnum.Pending
+            SLAViewModel.AgreementSigned = Nothing
+        Next
+
+        Return New ServerReplyContext
+    End Function
+
 #End Region
 
 End Class

@@ -535,14 +535,69 @@ Partial Public Class PupilActivityViewModelCollection
   End Function
 
   ''' <summary>
-  ''' TabVisible is raised on the root first, so tab visibility follows the new mode; dragging is turned off.
+  ''' TabVisible is raised on the root first, so tab visibility follows the new mode even when no
+  ''' reload starts. The three study transfer and progress modes and TransferAuditionToGroup
+  ''' reload the list and enable dragging. InviteAudition reloads but returns before AllowDrag is
+  ''' set, so dragging keeps its previous value. Every other mode turns dragging off without a
+  ''' reload.
   ''' </summary>
   Public Overridable Sub PupilActivityViewModeChanged()
     If RootViewModel IsNot Nothing Then
       RootViewModel.RaisePropertyChanged("TabVisible")
     End If
+    If (PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.TransferAuditionToStudy) OrElse (PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.ProgressStudy) OrElse (PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.TransferStudyToStudy) Then
+      ' The reload runs on a background task and is not awaited. This method returns, and
+      ' AllowDrag is set, before the refreshed data arrives.
+      Task.Run(
+            Async Function() As Task
+              Await RefetchCollection(False) ' Reload Data from Database & Update View Model
+            End Function)
+      AllowDrag = True
+      Return
+    End If
+
+    If PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.TransferAuditionToGroup Then
+      Task.Run(
+            Async Function() As Task
+              Await RefetchCollection(False) ' Reload Data from Database & Update View Model
+            End Function)
+      AllowDrag = True
+      Return
+    End If
+
+    If PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.TransferAuditionToGroup Then
+      Task.Run(
+            Async Function() As Task
+              Await RefetchCollection(False) ' Reload Data from Database & Update View Model
+            End Function)
+      Return
+    End If
+
+    If PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.InviteAudition Then
+
+      ' AllowDrag is not touched on this path.
+      Task.Run(
+          Async Function() As Task
+            Await RefetchCollection(False) ' Reload Data from Database & Update View Model
+          End Function)
+      Return
+    End If
     AllowDrag = False
   End Sub
+
+  ''' <summary>
+  ''' Reads each activity of the list again from the database (only those whose record is loaded,
+  ''' unless IncludeNotLoaded), then refreshes the list so the view shows the stored values. A
+  ''' failed read leaves that activity as it was.
+  ''' </summary>
+  Public Async Function RefetchCollection(IncludeNotLoaded As Boolean) As Task
+    For Each PupilActivityViewModel In VmList.ToList
+      If IncludeNotLoaded OrElse PupilActivityViewModel.ItemLoadedAndNotDeleted Then
+        Await PupilActivityViewModel.GetItemAsync()
+      End If
+    Next
+    RefreshCollectionList(CurrentListViewModel)
+  End Function
 
   ''' <summary>
   ''' Overridable so derived collections can start with a different filter. The base accepts

@@ -189,4 +189,16 @@ Public Class ServerReplyContext
     End Sub
 
 
+    ''' <summary>
+    ''' Takes over the outcome of the first failed reply of Replies (its success flag, error and
+    ''' result information); when none failed, this reply is left as it is.
+    ''' </summary>
+    Public Sub MergeFromFirstFailedReply(Replies As IEnumerable(Of ServerReplyContext))
+        Dim Failed As ServerReplyContext = Replies?.FirstOrDefault(Function(x) x IsNot Nothing AndAlso x.Success = False)
+        If Failed Is Nothing Then Exit Sub
+        Success = False
+        ErrorContext = Failed.ErrorContext
+        ResultInformation = Failed.ResultInformation
+    End Sub
+
 End Class
