@@ -317,6 +317,15 @@ Public Class DiaryTeacherViewModel
             If EditDiaryInfoViewModel.SelectedActivity Is Nothing OrElse EditDiaryInfoViewModel.LKTaskResultViewModel Is Nothing Then Return Nothing
             ' Only results whose MarkAsDelivered matches the entry's result are offered.
             Dim x As IEnumerable(Of LKTaskResultViewModel) = EditDiaryInfoViewModel.TaskResultLK.Where(Function(y) y.MarkAsDelivered = EditDiaryInfoViewModel.LKTaskResultViewModel.MarkAsDelivered)
+            ' MadeUp is checked before MakeUp. An activity with both flags is filtered on
+            ' MadeUp only. A task result's made-up and make-up flags are read as the entry's own
+            ' list (EditDiaryInfoViewModel.AvailableTaskResultLK) reads them: a made-up session
+            ' offers results needing no makeup, a make-up session those needing one.
+            If EditDiaryInfoViewModel.SelectedActivity.MadeUp Then
+                x = x.Where(Function(y) y.MakeupRequired = False)
+            ElseIf EditDiaryInfoViewModel.SelectedActivity.MakeUp Then
+                x = x.Where(Function(y) y.MakeupRequired)
+            End If
             If EditDiaryInfoViewModel.LKTaskResultViewModel.MarkAsDelivered = False Then
                 x = x.Where(Function(y) Not y.MarkAsDelivered)
             End If
