@@ -13,6 +13,7 @@ Partial Public Class CommunicationsViewModel
         SMS
         SecureMessage
         JournalEntry
+        Mailshots
     End Enum
 
     Public Enum RecipientListTypeEnum

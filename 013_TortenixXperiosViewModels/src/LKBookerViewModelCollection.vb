@@ -88,7 +88,7 @@ Public Class LKBookerViewModelCollection
         'This has the capacity to load related data from other LKViewModels. It calls the base implementation for any additional
         'SetCurrentMethods that are needed
         If Index = -1 Then
-            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.Archive = False).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync((From i In Me.VMFilteredLK Where i.LKBookerModel.ID = XperiosViewModel.CurrentLKBookerModel.ID).FirstOrDefault)
         Else
             Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))
         End If

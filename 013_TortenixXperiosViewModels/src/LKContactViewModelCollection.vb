@@ -170,6 +170,8 @@ Public Class LKContactViewModelCollection
                     lst = lst.Where(Function(x) x.Individual = False OrElse x.Email <> "" OrElse x.WorkEmail <> "").OrderBy(Function(x) x.SortName)
                 Case CommunicationsViewModel.CommunicationModeEnum.Sms
                     lst = lst.Where(Function(x) x.Individual = False OrElse x.Mobile1 <> "" OrElse x.Mobile2 <> "").OrderBy(Function(x) x.SortName)
+                Case CommunicationsViewModel.CommunicationModeEnum.Mailshots
+                    lst = lst.Where(Function(x) x.Individual = True).OrderBy(Function(x) x.SortName)
                 Case Else
             End Select
         End If

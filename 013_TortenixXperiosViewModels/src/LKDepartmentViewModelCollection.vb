@@ -97,7 +97,7 @@ Public Class LKDepartmentViewModelCollection
         If Index = -1 Then
             ' Index -1 selects the user's own department within the filtered list. If it is
             ' absent, Nothing is passed as the current item.
-            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.Archive = False).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(z) z.LKDepartmentModel.ID = XperiosApp.Department).FirstOrDefault)
         Else
             Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))
         End If

@@ -122,7 +122,10 @@ Public Class LKDiscountCodeViewModelCollection
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
         Try
             If Index = -1 Then
-                Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.Archive = False).FirstOrDefault)
+                Await SetCurrentLKViewModelAsync(VMFilteredLK _
+                    .Where(Function(x)
+                        Return (x.ID = OptionalSelectedID OrElse x.LKDiscountCodeModel.DiscountCode = OptionalSelectedName)
+                    End Function).FirstOrDefault)
             Else
                 ' ElementAtOrDefault gives Nothing for an out-of-range index, which clears the
                 ' selection.
@@ -135,5 +138,12 @@ Public Class LKDiscountCodeViewModelCollection
 #End Region
 
 #End Region
+
+    ''' <summary>
+    ''' The discount code that SetSelectedAsync(-1) selects when the list loads: by its ID or by
+    ''' its code. Neither is set by default, so nothing is selected.
+    ''' </summary>
+    Public Property OptionalSelectedID As Guid
+    Public Property OptionalSelectedName As String
 
 End Class

@@ -551,4 +551,15 @@ Partial Public Class LKErrorLogViewModel
 	End Function
 
 #End Region 'Lookup Helper Methods
+	''' <summary>
+	''' The entry's position in its collection's list, or -1 when it stands in none.
+	''' </summary>
+	Public ReadOnly Property Index As Integer
+		Get
+			Dim Parent = TryCast(ParentCollection, LKErrorLogViewModelCollection)
+			If Parent Is Nothing OrElse Parent.VMLK Is Nothing Then Return -1
+			Return Parent.VMLK.IndexOf(Me)
+		End Get
+	End Property
+
 End Class

@@ -139,7 +139,7 @@ Public Class LKErrorLogViewModelCollection
 	Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
 		' -1 selects the item whose own Index is -1, not a list position.
 		If Index = -1 Then
-			Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.Archive = False).FirstOrDefault)
+			Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(q) q.Index = Index).FirstOrDefault)
 		Else
 			Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))
 		End If

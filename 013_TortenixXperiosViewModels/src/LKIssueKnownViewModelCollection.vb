@@ -110,7 +110,7 @@ Public Class LKIssueKnownViewModelCollection
         ' search covers only the filtered view, so an entry that is filtered out, archived or
         ' beyond the take limit gives Nothing.
         If Index = -1 Then
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = Client.Properties.SelectedKnownIssue).FirstOrDefault)
         Else
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))
         End If

@@ -109,7 +109,7 @@ Public Class LKIssueViewModelCollection : Inherits LKBaseViewModelCollection
         If Index = -1 Then
             ' Index -1 picks the entry whose ID equals Settings.DefaultSQLGuid. If none is shown,
             ' Nothing is passed.
-            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(l) l.ID = Settings.DefaultSQLGuid).FirstOrDefault)
         Else
             Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))
         End If

@@ -188,6 +188,12 @@ Public Class LKResourceViewModelCollection
 #End Region
 
 #Region "Filters"
+    ''' <summary>
+    ''' The resource that SetSelectedAsync(-1) selects when the list loads. Guid.Empty (none)
+    ''' until set.
+    ''' </summary>
+    Public Property CBAlias As Guid
+
     'search parameters and category
     'Tortenix resource specific
     Private m_ResourceGroup As Guid?
@@ -564,7 +570,7 @@ Public Class LKResourceViewModelCollection
         If Index = -1 Then
             ' Selection works on VMFilteredLK, which may hide status-2 rows and is capped at
             ' LookupTakeNo. With no matching CBAlias, Nothing is passed on.
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.Archive = False).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(ResourceVM) ResourceVM.LKResourceModel.ResourceID = CBAlias).FirstOrDefault)
         Else
             ' Index counts within the filtered and capped list, not within VMLK.
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

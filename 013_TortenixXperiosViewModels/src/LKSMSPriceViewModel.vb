@@ -118,7 +118,7 @@ Public Class LKSMSPriceViewModelCollection
         If Index = -1 Then
             ' Index -1 picks the first visible item with no model or with Unassigned set, or
             ' Nothing when there is none.
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.Archive = False).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.LKSMSPriceModel Is Nothing OrElse x.LKSMSPriceModel.Unassigned = True).FirstOrDefault())
         Else
             ' Index counts positions in the filtered view, not in VMLK. It is only meaningful
             ' under the filter and archive setting that produced it.

@@ -510,12 +510,20 @@ Public Class LKServiceTypeViewModelCollection
         Return serviceTypeReply
     End Function
 
+    ''' <summary>
+    ''' The category a service type lookup selects when it loads. All (0) is no category of a
+    ''' service type of its own (ServiceTypeModel.ServiceTypeCategoryEnum starts at 1).
+    ''' </summary>
+    Public Enum ServiceTypeCategory As Byte
+        All = 0
+    End Enum
+
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
         ' Selection works on the filtered list, so Index is a position in what is shown, not in
         ' VMLK. With -1 it takes the first visible entry of category All, or Nothing if there is
         ' none.
         If Index = -1 Then
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.Archive = False).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategory.All).FirstOrDefault)
         Else
             ' ElementAtOrDefault gives Nothing for an index outside the filtered list, and that
             ' Nothing is passed on as the selection.

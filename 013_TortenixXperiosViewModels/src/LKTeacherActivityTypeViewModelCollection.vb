@@ -120,7 +120,7 @@ Public Class LKTeacherActivityTypeViewModelCollection
     ' -1 selects by TeacherActivityTypeId, searching only items the current filter and archive
     ' setting keep.
     If Index = -1 Then
-      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.Archive = False).FirstOrDefault)
+      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = TeacherActivityTypeId).FirstOrDefault)
     Else
       ' Index counts positions in the filtered view, not in VMLK.
       Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))
@@ -128,5 +128,11 @@ Public Class LKTeacherActivityTypeViewModelCollection
 
   End Function
 #End Region
+
+  ''' <summary>
+  ''' The teacher activity type that SetSelectedAsync(-1) selects when the list loads. Guid.Empty
+  ''' (none) until set.
+  ''' </summary>
+  Public Property TeacherActivityTypeId As Guid
 
 End Class

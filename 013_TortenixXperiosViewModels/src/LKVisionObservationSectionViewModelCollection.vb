@@ -152,11 +152,17 @@ Public Class LKVisionObservationSectionViewModelCollection
     If Index = -1 Then
       ' The search runs over the filtered view, so an item hidden by the archive rule, the text
       ' or the cap yields Nothing.
-      Await SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.Archive = False).FirstOrDefault)
+      Await SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.ID = ObjectId).FirstOrDefault)
     Else
       ' Index is a position in the filtered view, not in VMLK.
       Await SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))
     End If
   End Function
+
+  ''' <summary>
+  ''' The observation section that SetSelectedAsync(-1) selects when the list loads. Guid.Empty
+  ''' (none) until set.
+  ''' </summary>
+  Public Property ObjectId As Guid
 
 End Class

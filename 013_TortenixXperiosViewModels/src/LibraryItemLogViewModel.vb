@@ -39,6 +39,8 @@ Partial Public Class LibraryItemLogViewModel
             ' during initialisation.
             Me.ParentCollection.VmList.Add(Me)
         End If
+        ' Every log view model starts with its relationship set to NotSpecified.
+        Relationship = TortenixCoreEnums.XeroRelationship.NotSpecified
         ' The literal text "LibraryItemLogs"; code that compares item type descriptions must
         ' use exactly this text.
         Me.ItemTypeDsc = "LibraryItemLogs"
@@ -3849,5 +3851,10 @@ Partial Public Class LibraryItemLogViewModel
         Return True
     End Function
 
+
+    ''' <summary>
+    ''' The log entry's relationship to an accounts contact; NotSpecified when the entry is made.
+    ''' </summary>
+    Public Property Relationship As TortenixCoreEnums.XeroRelationship
 
 End Class

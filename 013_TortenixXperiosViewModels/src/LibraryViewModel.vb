@@ -215,8 +215,12 @@ Public Class LibraryViewModel
 
     Public ReadOnly Property DisplayResourceURL As Boolean
         Get
-            ' No item type of this version hides its resource URL (the EBook_PDF test stands in LibraryViewModel.Other.vb).
-            Return True
+            ' EBook_PDF is the only item type whose resource URL is hidden.
+            If LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.EBook_PDF Then
+                Return False
+            Else
+                Return True
+            End If
         End Get
     End Property
 #End Region

@@ -777,9 +777,10 @@ Partial Public Class SchoolViewModel
 
     ''' <summary>
     ''' Resets per-item state before an item is fetched, so nothing from the previous record carries
-    ''' over. The dependants mask is the one the caller passed to GetItemAsync.
+    ''' over. The dependants mask is set here so the fetch includes the activity parent data.
     ''' </summary>
     Public Overrides Sub BeforeGetItem()
+        IncludeDependantsMask = IncludeDependantsMasks.ActivityParent
         ' This goes through the ActivityPlanViewModelCollection getter. It therefore relies on
         ' RootViewModel implementing IActivityServiceViewModel, since the getter returns Nothing
         ' otherwise. A fresh empty list means no activity plan counts as loaded for the new item.
@@ -819,5 +820,13 @@ Partial Public Class SchoolViewModel
 
     End Function
 
+
+    ''' <summary>
+    ''' The dependants a school's card reads with its record: as the parent of activities it
+    ''' shows its contacts, rooms and subsidies.
+    ''' </summary>
+    Public Enum IncludeDependantsMasks
+        ActivityParent = SchoolDependantEnum.ContactAssociationModel Or SchoolDependantEnum.VenueRoomModel Or SchoolDependantEnum.SubsidyModel
+    End Enum
 
 End Class

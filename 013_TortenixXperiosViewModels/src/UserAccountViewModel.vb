@@ -1562,18 +1562,24 @@ Partial Public Class UserAccountViewModel
             Case NameOf(ReadEmail)
                 ' If the read email property changes, we need to re-determine the email access string
                 RaisePropertyChanged(NameOf(EmailAccess))
+                ' No save is made while the object is not loaded, so values set during loading do
+                ' not write back to the database.
+                If ObjectState IsNot Nothing Then
                     ' This is a thread-pool task that is not awaited, so the setter returns before
                     ' the save finishes. The reply from SaveUserAccountAsync is not read here. The
                     ' lambda reads ItemModel when it runs, not when it is queued.
                     Threading.Tasks.Task.Run(Async Function()
                                                  Await DatabaseManagerViewModel.SaveUserAccountAsync(ItemModel)
                                              End Function)
+                End If
             Case NameOf(SendEmail)
                 ' If the send email property changes, we need to re-determine the email access string
                 RaisePropertyChanged(NameOf(EmailAccess))
+                If ObjectState IsNot Nothing Then
                     Threading.Tasks.Task.Run(Async Function()
                                                  Await DatabaseManagerViewModel.SaveUserAccountAsync(ItemModel)
                                              End Function)
+                End If
             Case NameOf(Expires)
                 ' If the expires property changes, we need to reconsider whether or not the account has expired
                 RaisePropertyChanged(NameOf(StatusIcon_Visible))
@@ -1724,5 +1730,14 @@ Partial Public Class UserAccountViewModel
 #End Region
 
 #End Region
+
+    ''' <summary>
+    ''' The state of the account's record, or Nothing until its model has been read.
+    ''' </summary>
+    Public ReadOnly Property ObjectState As DataEnums.ObjectStateEnum?
+        Get
+            Return ItemModel?.ObjectState
+        End Get
+    End Property
 
 End Class

@@ -25,10 +25,14 @@ Partial Public Class UsersReportViewModel
     End Property
     Public ReadOnly Property AddInfoVisible As Boolean
         Get
+            ' Only unsaved records, whose ID is still empty, can show extra info. A saved record
+            ' always returns False here.
+            If Me.ID = Guid.Empty Then
                 ' A missing menu item is treated the same as a record card.
                 If MenuItem Is Nothing OrElse MenuItem.ItemType = MenuCommandType.RecordCard Then
                     Return True
                 End If
+            End If
             Return False
         End Get
     End Property
@@ -75,5 +79,10 @@ Partial Public Class UsersReportViewModel
             Return "This report will return a list of all users Lorem ipsum dolor sit amet, consectetur adipiscing elit, sed do eiusmod tempor incididunt ut labore et dolore magna aliqua. Ut enim ad minim veniam, quis nostrud exercitation ullamco laboris nisi ut aliquip ex ea commodo consequat. Duis aute irure dolor in reprehenderit in voluptate velit esse cillum dolore eu fugiat nulla pariatur. Excepteur sint occaecat cupidatat non proident, sunt in culpa qui officia deserunt mollit anim id est laborum"
         End Get
     End Property
+
+    ''' <summary>
+    ''' The saved record the report shows; Guid.Empty while it shows none.
+    ''' </summary>
+    Public Property ID As Guid
 
 End Class

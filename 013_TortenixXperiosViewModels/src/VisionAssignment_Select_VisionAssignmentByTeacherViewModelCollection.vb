@@ -88,6 +88,10 @@ Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModelCollectio
 
   Private Async Function LoadListAsync(ServerReply As Core.ServerModelListReplyContext(Of Models.VisionAssignment_Select_VisionAssignmentByTeacherModel)) As Task
 
+    ' The page number is reset before the reply is checked, so it is zero even after a failed
+    ' load.
+    ViewModel.ServerContext.LastRequestPageNo = 0
+
     If ServerReply.Success Then
 
       ' The list is cleared only on success. A failed reply leaves the previous items in place.

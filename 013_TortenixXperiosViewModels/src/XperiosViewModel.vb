@@ -27,6 +27,12 @@ Partial Public Class XperiosViewModel
 
     Public Shared Property CurrentUserModel As UserModel
 
+    ''' <summary>
+    ''' The booker a booker lookup selects when it loads. A blank model until a booker is made
+    ''' current: its ID matches no booker, so none is selected.
+    ''' </summary>
+    Public Shared Property CurrentLKBookerModel As New LKBookerModel
+
     Public Shared Property UseLicence As Boolean = True
 
     Public Shared Property LastCheckedForUpdate As Date

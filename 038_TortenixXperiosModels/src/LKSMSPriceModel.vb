@@ -29,6 +29,11 @@ Public Class LKSMSPriceModel
 	''' </summary>
 	<DataMember>
 	Public Property Price As Decimal
+	''' <summary>
+	''' A price not yet given to a customer's account: a price lookup selects the first such
+	''' price when it loads.
+	''' </summary>
+	Public Property Unassigned As Boolean
 #End Region
 
 #Region "ILKRowBaseModel Properties"

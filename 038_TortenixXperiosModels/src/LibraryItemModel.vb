@@ -40,6 +40,7 @@ Public Class LibraryItemModel
         <System.ComponentModel.Description("Private Resource")> PrivateResource = 2
         <System.ComponentModel.Description("URL")> URL = 3
         <System.ComponentModel.Description("Scribe")> Scribe = 4
+        <System.ComponentModel.Description("EBook (PDF)")> EBook_PDF = 5
 
     End Enum
 

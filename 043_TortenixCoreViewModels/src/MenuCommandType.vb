@@ -6,7 +6,12 @@ Public Enum MenuCommandType
   Menu = 4
   Section = 5
   ''' <summary>
-  ''' Numbering jumps from 5 to 10, so values 6 to 9 are unused.
+  ''' A record card's list tabs: a fixed list, and one whose rows come from a query.
+  ''' </summary>
+  StaticListTab = 6
+  DynamicListTab = 7
+  ''' <summary>
+  ''' Numbering jumps from 7 to 10, so values 8 and 9 are unused.
   ''' </summary>
   RecordCard = 10
   Tasks = 11

@@ -187,7 +187,9 @@ Namespace Global.Tortenix.Xperios.ViewModels
         Public ReadOnly Property ShowExecute As Boolean
             Get
                 Select Case MenuItemType
-                    Case MenuCommandType.RecordCard
+                    ' List tabs fall under neither ShowReadWrite nor ShowExecute, so they show no
+                    ' access controls. Record cards use read/write instead of execute.
+                    Case MenuCommandType.StaticListTab, MenuCommandType.DynamicListTab, MenuCommandType.RecordCard
                         Return False
                     Case Else
                         Return True
@@ -198,6 +200,10 @@ Namespace Global.Tortenix.Xperios.ViewModels
         Public ReadOnly Property AccessDescription As String
             Get
                 Select Case MenuItemType
+                    ' List tabs have no access of their own to describe, so the text is always
+                    ' empty for them.
+                    Case MenuCommandType.StaticListTab, MenuCommandType.DynamicListTab
+                        Return ""
                     Case MenuCommandType.RecordCard
                         Dim sString = ""
                         If ReadAccess Then
