@@ -55,6 +55,17 @@ Partial Public Class MessageContentTemplateViewModel
     Return True
   End Function
 
+  Public Overrides Async Function SetDefaultsAsync() As Task(Of Boolean)
+
+    Me.OverrideType = MessageContentTemplateModel.OverrideTypeEnum.None
+    Me.Share = False
+    Me.MessageContentCategory = MessageContentTemplateModel.MessageContentCategoryEnum.Generic
+    Me.MessageContentType = MessageContentTemplateModel.MessageContentTypeEnum.Notification
+
+    Return Await MyBase.SetDefaultsAsync()
+
+  End Function
+
   Public Overrides Async Function OKToSaveAsync() As Task(Of ServerReplyContext)
 
     ' In VB, Nothing = "" is True, so this catches unset values too.

@@ -1517,10 +1517,16 @@ Partial Public Class TeacherContractViewModel
 
     Public Async Function LoadTeachingContract(LKAcademicYearViewModel As LKAcademicYearViewModel) As Task
         ' ToList takes a snapshot so changes to VmList during the await do not break the loop.
-        ' Only the first plan is examined: its plan years for the chosen academic year are loaded.
+        ' Only the first plan is examined, because both branches exit after it.
         For Each activity As ActivityPlanViewModel In ParentCollection.TeacherViewModel.ActivityPlanViewModelCollection.VmList.ToList
-            Await activity.LoadCurrentYearActivityPlanYearLookupAsync(LKAcademicYearViewModel)
-            Exit For
+
+            If activity.AcademicYearCollectionLoaded = False Then
+                Await activity.TeacherViewModel.LoadYearCollectionAsync(activity.AcademicYear)
+                Exit For
+            Else
+                Exit For
+
+            End If
         Next
     End Function
 

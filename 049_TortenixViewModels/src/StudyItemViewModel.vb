@@ -992,11 +992,21 @@ Partial Public Class StudyItemViewModel
 
 
     Public Async Function UpdateLKData(StudyItemProxy As StudyItemProxy) As Task
-        ' An added or modified model is sent to the sync store (the study item proxy keeps whole
-        ' models there), and a deleted one sends only its StudyItem key. A model that is neither
-        ' sends nothing.
+        ' An added or modified model sends all six fields as a sync record (the study item
+        ' proxy's sync record is a StudyItemModel), and a deleted one sends only its StudyItem
+        ' key. A model that is neither sends nothing. The proxy reads the master choice from
+        ' itself, so the calls take no UseMasterDatabase argument.
         If Me.ItemModel.WasAddedOrModified Then
-            Await StudyItemProxy.UpdateStudyItemToSyncAsync(True, Me.ItemModel)
+            Dim SyncModel As New StudyItemModel With {
+                .StudyItem = Me.StudyItem,
+                .StudyItemDsc = Me.StudyItemDsc,
+                .Study = Me.Study,
+                .Cost = Me.Cost,
+                .StudyItemType = Me.StudyItemType,
+                .LedgerCode = Me.LedgerCode
+            }
+
+            Await StudyItemProxy.UpdateStudyItemToSyncAsync(True, SyncModel)
         Else
             If Me.ItemModel.WasDeleted Then
                 Await StudyItemProxy.DeleteStudyItemToSyncAsync(True, Me.StudyItem)
