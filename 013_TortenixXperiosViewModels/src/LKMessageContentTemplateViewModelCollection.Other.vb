@@ -6,9 +6,6 @@ Imports System.ComponentModel
 Imports Tortenix.Xperios.Models
 
 Partial Public Class LKMessageContentTemplateViewModelCollection
-                Case UsageEnum.SystemSettings
-                    Dim lstMessageContentCategory = CoreFunctions.GetEnumList(Of MessageContentTemplateModel.MessageContentCategoryEnum)()
-                    Return lstMessageContentCategory.Where(Function(x) x.Key = MessageContentTemplateModel.MessageContentCategoryEnum.SystemSettingAppointmentMessage OrElse x.Key = MessageContentTemplateModel.MessageContentCategoryEnum.SystemSettingReminderMessage).OrderBy(Function(x) x.Value)
     ''' <summary>
     ''' This is the primary template category for the selected service category. Several storage
     ''' movements share StockMovement, and Aktenanlage and Auftrag share NewFolderService.
@@ -63,11 +60,5 @@ Partial Public Class LKMessageContentTemplateViewModelCollection
             End Select
         End Get
     End Property
-
-                ' A template matches if its category equals either mapped category that is not
-                ' None. For example, Vermietung accepts RentalAgreement or RentOfFolders, Kurier
-                ' accepts only CourierMovement, and an unmapped service category maps both to
-                ' None, so nothing matches.
-                Return From x In lstModel Where x.MessageContentTemplateDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.OverrideType = 2 AndAlso ((x.MessageContentCategory = FilterMessageContentCategory1 AndAlso FilterMessageContentCategory1 <> MessageContentTemplateModel.MessageContentCategoryEnum.None) OrElse (x.MessageContentCategory = FilterMessageContentCategory2 AndAlso FilterMessageContentCategory2 <> MessageContentTemplateModel.MessageContentCategoryEnum.None)) Order By x.MessageContentTemplateDsc
 
 End Class

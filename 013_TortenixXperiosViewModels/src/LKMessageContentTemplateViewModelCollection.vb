@@ -92,8 +92,12 @@ Public Class LKMessageContentTemplateViewModelCollection
 
     Public ReadOnly Property AvailableMessageContentCategoryEnums As IEnumerable(Of KeyValuePair(Of MessageContentTemplateModel.MessageContentCategoryEnum, String))
         Get
-            ' Every usage offers the full list, sorted by display text.
+            ' SystemSettings offers only the two system-setting message categories. Every other
+            ' usage offers the full list. All lists are sorted by display text.
             Select Case Usage
+                Case UsageEnum.SystemSettings
+                    Dim lstMessageContentCategory = CoreFunctions.GetEnumList(Of MessageContentTemplateModel.MessageContentCategoryEnum)()
+                    Return lstMessageContentCategory.Where(Function(x) x.Key = MessageContentTemplateModel.MessageContentCategoryEnum.SystemSettingAppointmentMessage OrElse x.Key = MessageContentTemplateModel.MessageContentCategoryEnum.SystemSettingReminderMessage).OrderBy(Function(x) x.Value)
                 Case UsageEnum.ServiceType
                     Dim lstMessageContentCategory = CoreFunctions.GetEnumList(Of MessageContentTemplateModel.MessageContentCategoryEnum)()
                     Return lstMessageContentCategory.OrderBy(Function(x) x.Value)
@@ -140,13 +144,59 @@ Public Class LKMessageContentTemplateViewModelCollection
             Return m_ServiceTypeCategory
         End Get
         Set(value As ServiceTypeModel.ServiceTypeCategoryEnum)
-            ' A change reloads the lookup and moves the selection to the first matching template.
+            ' FilterMessageContentCategory1 and 2 depend on this value, so a change reloads the
+            ' lookup and moves the selection to the first matching template.
             If ChangePropertyValue(m_ServiceTypeCategory, value) Then
                 RaisePropertyChanged("ServiceTypeCategory")
                 RefreshLookupList()
                 Me.CurrentLKModel = VMFilteredLK.FirstOrDefault
             End If
         End Set
+    End Property
+
+    ''' <summary>
+    ''' The template category of the service type's own category: its tuition, events, groups,
+    ''' auditions, hires, exam sessions, studies or consultations. Allowances and resource
+    ''' purchases have none.
+    ''' </summary>
+    Public ReadOnly Property FilterMessageContentCategory1 As MessageContentTemplateModel.MessageContentCategoryEnum
+        Get
+            Select Case ServiceTypeCategory
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.CentreDirectTuition,
+                     ServiceTypeModel.ServiceTypeCategoryEnum.SchoolDirectTuition,
+                     ServiceTypeModel.ServiceTypeCategoryEnum.IndirectTuition,
+                     ServiceTypeModel.ServiceTypeCategoryEnum.Centre1to1Tuition,
+                     ServiceTypeModel.ServiceTypeCategoryEnum.School1to1Tuition,
+                     ServiceTypeModel.ServiceTypeCategoryEnum.Home1to1Tuition
+                    Return MessageContentTemplateModel.MessageContentCategoryEnum.Tuition
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.Events
+                    Return MessageContentTemplateModel.MessageContentCategoryEnum.Events
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.GroupMembership
+                    Return MessageContentTemplateModel.MessageContentCategoryEnum.GroupMembership
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.Auditions
+                    Return MessageContentTemplateModel.MessageContentCategoryEnum.Auditions
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.PupilResourceHire,
+                     ServiceTypeModel.ServiceTypeCategoryEnum.OrganisationResourceHire
+                    Return MessageContentTemplateModel.MessageContentCategoryEnum.Hires
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.ExamsSessions
+                    Return MessageContentTemplateModel.MessageContentCategoryEnum.ExamSessions
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.Study
+                    Return MessageContentTemplateModel.MessageContentCategoryEnum.Study
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.ScheduledPurchases
+                    Return MessageContentTemplateModel.MessageContentCategoryEnum.Consultations
+                Case Else
+                    Return MessageContentTemplateModel.MessageContentCategoryEnum.None
+            End Select
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The category shared by every service type: Generic.
+    ''' </summary>
+    Public ReadOnly Property FilterMessageContentCategory2 As MessageContentTemplateModel.MessageContentCategoryEnum
+        Get
+            Return MessageContentTemplateModel.MessageContentCategoryEnum.Generic
+        End Get
     End Property
 
 
@@ -173,7 +223,10 @@ Public Class LKMessageContentTemplateViewModelCollection
                 Return From x In lstModel Where x.MessageContentTemplateDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.OverrideType = 1 Order By x.MessageContentTemplateDsc
 
             Case UsageEnum.ServiceType
-                Return From x In lstModel Where x.MessageContentTemplateDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.OverrideType = 2 Order By x.MessageContentTemplateDsc
+                ' A template matches if its category equals either mapped category that is not
+                ' None: a tuition service type accepts Tuition or Generic templates, and a category
+                ' with no template category of its own accepts only Generic ones.
+                Return From x In lstModel Where x.MessageContentTemplateDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.OverrideType = 2 AndAlso ((x.MessageContentCategory = FilterMessageContentCategory1 AndAlso FilterMessageContentCategory1 <> MessageContentTemplateModel.MessageContentCategoryEnum.None) OrElse (x.MessageContentCategory = FilterMessageContentCategory2 AndAlso FilterMessageContentCategory2 <> MessageContentTemplateModel.MessageContentCategoryEnum.None)) Order By x.MessageContentTemplateDsc
             Case Else
                 If XperiosViewModel.CurrentCustomerModel.IsMasterDatabase Then
                     Return From x In lstModel Where x.MessageContentTemplateDsc.ToLower.StartsWith(LKFilter.ToLower) Order By x.MessageContentTemplateDsc

@@ -181,6 +181,12 @@ Public Class MessageContentTemplateModel
         <Description("Hires")>
         Hires = 9
 
+        <Description("System Setting Appointment Message")>
+        SystemSettingAppointmentMessage = 15
+
+        <Description("System Setting Reminder Message")>
+        SystemSettingReminderMessage = 16
+
     End Enum
 
     ''' <summary>
