@@ -401,6 +401,8 @@ Partial Public Class GroupMemberViewModel
                 Dim ret = Await New GroupMemberProxy(UseMaster, False).GroupMemberLookupItemAsync(Me.ProgressedFrom.Value)
                 Me.m_ProgressedFrom_GroupMemberLK = If(ret.Success, New LKGroupMemberViewModel With {.LKGroupMemberModel = ret.Model}, Nothing)
             End If
+            ' Records which ID the cached record was loaded for, next to the loaded flag.
+            Me.zz_LKID_ProgressedFrom_GroupMemberLK = Me.ProgressedFrom
             Me.zz_LKLoaded_ProgressedFrom_GroupMemberLK = True
             Me.zz_LK_ProgressedFrom_GroupMemberLK_Loading = False
         End If
@@ -418,6 +420,7 @@ Partial Public Class GroupMemberViewModel
     Private m_ProgressedFrom_GroupMemberLK As LKGroupMemberViewModel
     Private zz_LKLoadStarted_ProgressedFrom_GroupMemberLK As Boolean = False
     Private zz_LKLoaded_ProgressedFrom_GroupMemberLK As Boolean = False
+    Private zz_LKID_ProgressedFrom_GroupMemberLK As Guid?
     Private zz_LK_ProgressedFrom_GroupMemberLK_Loading As Boolean = False
     Public Property ProgressedFrom_GroupMemberLK As LKGroupMemberViewModel
         Get

@@ -514,6 +514,7 @@ Public Class HireManagerViewModel
   ''' <returns></returns>
   Public Async Function LoadDebtorActivityAsync() As Task(Of ServerReplyContext)
 
+    Dim sbpParams As SPB_SelectPupilActivityForHire
 
     Dim srcReplyContext As ServerReplyContext
 

@@ -652,12 +652,71 @@ Partial Public Class HireViewModel
     End Property
 
     ''' <summary>
-    ''' Awaits the term 5 invoice-line lookup (OnTerm5InvoiceLineIDChanged), which announces it once
-    ''' loaded. With no ID set there is nothing to load.
+    ''' Loads the second invoice-line lookup on a background task and then announces it. If the load
+    ''' throws, the exception is rethrown. Finally still releases the write lock, and no change
+    ''' notification is raised.
     ''' </summary>
     Public Async Function EnsureTerm5InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
-        If Me.Term5InvoiceLineID.HasValue Then Await OnTerm5InvoiceLineIDChanged()
+        Await BackgroundInvokeWithStatus(Async Function()
+                                             VMLock.EnterWriteLock()
+                                             Try
+                                                 ' The field is replaced while the write lock is
+                                                 ' held, so other users of VMLock wait until the new
+                                                 ' lookup is in place.
+                                                 Me.m_Term5InvoiceLineID_DLInvoiceLineLK = Await Term5InvoiceLineID_DLInvoiceLineLKAsync()
+                                             Catch ex As Exception
+                                                 Throw
+                                             Finally
+                                                 VMLock.ExitWriteLock()
+                                             End Try
+                                             ' This is raised only after the write lock is
+                                             ' released, so listeners that read the lookup back do
+                                             ' not run while the lock is still held.
+                                             Me.RaisePropertyChanged("Term5InvoiceLineID_DLInvoiceLineLK")
+                                         End Function, 20000, "", XperiosLanguage.GetLanguageString("_BackgroundLoad", "Loading..."))
     End Function
+
+    ''' <summary>
+    ''' Reads the invoice line that Term5InvoiceLineID names; Nothing when no ID is set or the line
+    ''' cannot be read.
+    ''' </summary>
+    Private Async Function Term5InvoiceLineID_DLInvoiceLineLKAsync() As Task(Of LKDLInvoiceLineViewModel)
+        Return Await LKDLInvoiceLineViewModel.Current(Me.Term5InvoiceLineID)
+    End Function
+
+    ''' <summary>
+    ''' Runs Work on a background task, showing Status as the busy text of the screen that holds this
+    ''' hire while it runs, and waits for it at most TimeoutMilliseconds (the work then carries on
+    ''' alone). An exception of Work reaches the caller. Title names the job.
+    ''' </summary>
+    Private Async Function BackgroundInvokeWithStatus(Work As Func(Of Task), TimeoutMilliseconds As Integer, Title As String, Status As String) As Task
+        Dim Screen As IUpdateableViewModel = Me.ParentUpdateableViewModel
+        If Screen IsNot Nothing Then Screen.StartScreenUpdate(Status)
+        Try
+            Dim WorkTask As Task = Task.Run(Work)
+            If Await Task.WhenAny(WorkTask, Task.Delay(TimeoutMilliseconds)) Is WorkTask Then Await WorkTask
+        Finally
+            If Screen IsNot Nothing Then Screen.EndScreenUpdate()
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The write lock over this hire's loaded lookups. It has no thread affinity, so a load that
+    ''' awaits between EnterWriteLock and ExitWriteLock may release it on another thread.
+    ''' </summary>
+    Private ReadOnly VMLock As New ViewModelWriteLock
+
+    Private Class ViewModelWriteLock
+        Private ReadOnly Gate As New System.Threading.SemaphoreSlim(1, 1)
+
+        Public Sub EnterWriteLock()
+            Gate.Wait()
+        End Sub
+
+        Public Sub ExitWriteLock()
+            Gate.Release()
+        End Sub
+    End Class
 
 #End Region
 

@@ -25,6 +25,46 @@ Partial Public Class HireViewModel
 
 #Region " ENHANCEMENTS "
 
+    ''' <summary>
+    ''' Parent_X: field X as the parent pupil-activity record (PupilActivityViewModel, which this hire
+    ''' overrides) holds it, as text. The _Visible properties below read it.
+    ''' </summary>
+    Public ReadOnly Property Parent_MultiDiscount As String
+        Get
+            Return $"{MyBase.MultiDiscount}"
+        End Get
+    End Property
+    Public ReadOnly Property Parent_MultiDiscountType As String
+        Get
+            Return $"{MyBase.MultiDiscountType}"
+        End Get
+    End Property
+    Public ReadOnly Property Parent_MultiDiscountValue As String
+        Get
+            Return $"{MyBase.MultiDiscountValue}"
+        End Get
+    End Property
+    Public ReadOnly Property Parent_Narrative As String
+        Get
+            Return $"{MyBase.Narrative}"
+        End Get
+    End Property
+    Public ReadOnly Property Parent_Notes As String
+        Get
+            Return $"{MyBase.Notes}"
+        End Get
+    End Property
+    Public ReadOnly Property Parent_OfferDate As String
+        Get
+            Return $"{MyBase.OfferDate}"
+        End Get
+    End Property
+    Public ReadOnly Property Parent_ProgressedFrom As String
+        Get
+            Return $"{MyBase.ProgressedFrom}"
+        End Get
+    End Property
+
 #End Region ' ENHANCEMENTS
 
 #Region " ONACTIVATE "
@@ -36,6 +76,7 @@ Partial Public Class HireViewModel
     Public Overrides ReadOnly Property MultiDiscount_Visible As Boolean
         Get
             Dim result As Boolean
+            Dim screenCode As String = Me.Parent_MultiDiscount
 
             ' Visibility rule shared by every _Visible property here: a user setting of
             ' Visible always shows the field, Undefined or any other setting hides it, and
@@ -87,6 +128,7 @@ Partial Public Class HireViewModel
             ' A user-supplied formatted value takes precedence over the built-in formatting
             ' below.
             If Me.UserGetFormattedValue("MultiDiscountType", outVal) = False Then
+                Dim screenCode As String = Me.Parent_MultiDiscountType
 
                 If MultiDiscountType Is Nothing Then
                     outVal = ""
@@ -157,6 +199,7 @@ Partial Public Class HireViewModel
     Public Overrides ReadOnly Property MultiDiscountType_Visible As Boolean
         Get
             Dim result As Boolean
+            Dim screenCode As String = Me.Parent_MultiDiscountType
 
             Select Case Me.UserCodeCheckVisibility("MultiDiscountType")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Undefined
@@ -254,6 +297,7 @@ Partial Public Class HireViewModel
     Public Overrides ReadOnly Property MultiDiscountValue_Visible As Boolean
         Get
             Dim result As Boolean
+            Dim screenCode As String = Me.Parent_MultiDiscountValue
 
             Select Case Me.UserCodeCheckVisibility("MultiDiscountValue")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Undefined
@@ -336,6 +380,7 @@ Partial Public Class HireViewModel
     Public Overrides ReadOnly Property Narrative_Visible As Boolean
         Get
             Dim result As Boolean
+            Dim screenCode As String = Me.Parent_Narrative
 
             Select Case Me.UserCodeCheckVisibility("Narrative")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Undefined
@@ -418,6 +463,7 @@ Partial Public Class HireViewModel
     Public Overrides ReadOnly Property Notes_Visible As Boolean
         Get
             Dim result As Boolean
+            Dim screenCode As String = Me.Parent_Notes
 
             Select Case Me.UserCodeCheckVisibility("Notes")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Undefined
@@ -541,6 +587,7 @@ Partial Public Class HireViewModel
     Public Overrides ReadOnly Property OfferDate_Visible As Boolean
         Get
             Dim result As Boolean
+            Dim screenCode As String = Me.Parent_OfferDate
 
             Select Case Me.UserCodeCheckVisibility("OfferDate")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Undefined
@@ -648,6 +695,7 @@ Partial Public Class HireViewModel
     Public Overrides ReadOnly Property ProgressedFrom_Visible As Boolean
         Get
             Dim result As Boolean
+            Dim screenCode As String = Me.Parent_ProgressedFrom
 
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Undefined

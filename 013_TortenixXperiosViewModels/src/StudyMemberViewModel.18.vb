@@ -64,7 +64,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "LeaveRequestInfo", MaxLength:=255)>
 	_
-	Public ReadOnly Property PreviousStudyMember_LeaveRequestInfo As String
+	Public Property PreviousStudyMember_LeaveRequestInfo As String
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Return "(LeaveRequestInfo Value)"
@@ -75,6 +75,13 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.LeaveRequestInfo
 		End Get
+		Set(ByVal Value As String)
+			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
+			If vm Is Nothing = True Then
+				Exit Property
+			End If
+			vm.LKStudyMemberModel.LeaveRequestInfo = Value
+		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_LeaveRequestInfo_Label As String
@@ -117,7 +124,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "LeaveReason")>
 	_
-	Public ReadOnly Property PreviousStudyMember_LeaveReason As Nullable(Of Guid)
+	Public Property PreviousStudyMember_LeaveReason As Nullable(Of Guid)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim guidValue As Guid = Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -129,6 +136,13 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.LeaveReason
 		End Get
+		Set(ByVal Value As Nullable(Of Guid))
+			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
+			If vm Is Nothing = True Then
+				Exit Property
+			End If
+			vm.LKStudyMemberModel.LeaveReason = Value
+		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_LeaveReason_Label As String
@@ -171,7 +185,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "LeaveReasonInfo", MaxLength:=255)>
 	_
-	Public ReadOnly Property PreviousStudyMember_LeaveReasonInfo As String
+	Public Property PreviousStudyMember_LeaveReasonInfo As String
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Return "(LeaveReasonInfo Value)"
@@ -182,6 +196,13 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.LeaveReasonInfo
 		End Get
+		Set(ByVal Value As String)
+			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
+			If vm Is Nothing = True Then
+				Exit Property
+			End If
+			vm.LKStudyMemberModel.LeaveReasonInfo = Value
+		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_LeaveReasonInfo_Label As String
@@ -224,7 +245,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "FinishDate")>
 	_
-	Public ReadOnly Property PreviousStudyMember_FinishDate As Nullable(Of Date)
+	Public Property PreviousStudyMember_FinishDate As Nullable(Of Date)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim dtValue As Date = CType("01-Jan-2000", Date)
@@ -236,6 +257,13 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.FinishDate
 		End Get
+		Set(ByVal Value As Nullable(Of Date))
+			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
+			If vm Is Nothing = True Then
+				Exit Property
+			End If
+			vm.LKStudyMemberModel.FinishDate = Value
+		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_FinishDate_Formatted As String
@@ -291,7 +319,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "InvoiceTransID")>
 	_
-	Public ReadOnly Property PreviousStudyMember_InvoiceTransID As Nullable(Of Guid)
+	Public Property PreviousStudyMember_InvoiceTransID As Nullable(Of Guid)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim guidValue As Guid = Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -303,6 +331,13 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.InvoiceTransID
 		End Get
+		Set(ByVal Value As Nullable(Of Guid))
+			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
+			If vm Is Nothing = True Then
+				Exit Property
+			End If
+			vm.LKStudyMemberModel.InvoiceTransID = Value
+		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_InvoiceTransID_Label As String
@@ -345,7 +380,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "VATCode")>
 	_
-	Public ReadOnly Property PreviousStudyMember_VATCode As Nullable(Of Guid)
+	Public Property PreviousStudyMember_VATCode As Nullable(Of Guid)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim guidValue As Guid = Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -357,6 +392,16 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.VATCode
 		End Get
+		Set(ByVal Value As Nullable(Of Guid))
+			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
+			If vm Is Nothing = True Then
+				Exit Property
+			End If
+			If Value Is Nothing = True Then
+				Exit Property
+			End If
+			vm.LKStudyMemberModel.VATCode = CType(Value, Guid)
+		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_VATCode_Label As String
@@ -399,7 +444,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "VATRate")>
 	_
-	Public ReadOnly Property PreviousStudyMember_VATRate As Single
+	Public Property PreviousStudyMember_VATRate As Single
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim sngValue As Single = CType(1, Single)
@@ -411,6 +456,13 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.VATRate
 		End Get
+		Set(ByVal Value As Single)
+			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
+			If vm Is Nothing = True Then
+				Exit Property
+			End If
+			vm.LKStudyMemberModel.VATRate = Value
+		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_VATRate_Formatted As String
@@ -463,7 +515,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "OfferDate")>
 	_
-	Public ReadOnly Property PreviousStudyMember_OfferDate As Nullable(Of Date)
+	Public Property PreviousStudyMember_OfferDate As Nullable(Of Date)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim dtValue As Date = CType("01-Jan-2000", Date)
@@ -475,6 +527,13 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.OfferDate
 		End Get
+		Set(ByVal Value As Nullable(Of Date))
+			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
+			If vm Is Nothing = True Then
+				Exit Property
+			End If
+			vm.LKStudyMemberModel.OfferDate = Value
+		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_OfferDate_Formatted As String
@@ -530,7 +589,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "InviteDate")>
 	_
-	Public ReadOnly Property PreviousStudyMember_InviteDate As Nullable(Of Date)
+	Public Property PreviousStudyMember_InviteDate As Nullable(Of Date)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim dtValue As Date = CType("01-Jan-2000", Date)
@@ -542,6 +601,13 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.InviteDate
 		End Get
+		Set(ByVal Value As Nullable(Of Date))
+			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
+			If vm Is Nothing = True Then
+				Exit Property
+			End If
+			vm.LKStudyMemberModel.InviteDate = Value
+		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_InviteDate_Formatted As String
@@ -597,7 +663,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "AcceptDate")>
 	_
-	Public ReadOnly Property PreviousStudyMember_AcceptDate As Nullable(Of Date)
+	Public Property PreviousStudyMember_AcceptDate As Nullable(Of Date)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim dtValue As Date = CType("01-Jan-2000", Date)
@@ -609,6 +675,13 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.AcceptDate
 		End Get
+		Set(ByVal Value As Nullable(Of Date))
+			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
+			If vm Is Nothing = True Then
+				Exit Property
+			End If
+			vm.LKStudyMemberModel.AcceptDate = Value
+		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_AcceptDate_Formatted As String
@@ -664,7 +737,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "OfferInfo", MaxLength:=10000)>
 	_
-	Public ReadOnly Property PreviousStudyMember_OfferInfo As String
+	Public Property PreviousStudyMember_OfferInfo As String
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Return "(OfferInfo Value)"
@@ -675,6 +748,13 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.OfferInfo
 		End Get
+		Set(ByVal Value As String)
+			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
+			If vm Is Nothing = True Then
+				Exit Property
+			End If
+			vm.LKStudyMemberModel.OfferInfo = Value
+		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_OfferInfo_Label As String
@@ -717,7 +797,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "ChangeRequestDate")>
 	_
-	Public ReadOnly Property PreviousStudyMember_ChangeRequestDate As Nullable(Of Date)
+	Public Property PreviousStudyMember_ChangeRequestDate As Nullable(Of Date)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim dtValue As Date = CType("01-Jan-2000", Date)
@@ -729,6 +809,13 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.ChangeRequestDate
 		End Get
+		Set(ByVal Value As Nullable(Of Date))
+			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
+			If vm Is Nothing = True Then
+				Exit Property
+			End If
+			vm.LKStudyMemberModel.ChangeRequestDate = Value
+		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_ChangeRequestDate_Formatted As String
@@ -784,7 +871,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "ChangeRequestInfo", MaxLength:=1000)>
 	_
-	Public ReadOnly Property PreviousStudyMember_ChangeRequestInfo As String
+	Public Property PreviousStudyMember_ChangeRequestInfo As String
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Return "(ChangeRequestInfo Value)"
@@ -795,6 +882,13 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.ChangeRequestInfo
 		End Get
+		Set(ByVal Value As String)
+			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
+			If vm Is Nothing = True Then
+				Exit Property
+			End If
+			vm.LKStudyMemberModel.ChangeRequestInfo = Value
+		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_ChangeRequestInfo_Label As String
@@ -837,7 +931,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "PreviousStudyMember")>
 	_
-	Public ReadOnly Property PreviousStudyMember_PreviousStudyMember As Nullable(Of Guid)
+	Public Property PreviousStudyMember_PreviousStudyMember As Nullable(Of Guid)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim guidValue As Guid = Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -849,6 +943,13 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.PreviousStudyMember
 		End Get
+		Set(ByVal Value As Nullable(Of Guid))
+			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
+			If vm Is Nothing = True Then
+				Exit Property
+			End If
+			vm.LKStudyMemberModel.PreviousStudyMember = Value
+		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_PreviousStudyMember_Label As String

@@ -278,11 +278,18 @@ Partial Public Class StudyMemberViewModel
         ' is never replaced here, and a member key equal to Guid.Empty is answered without a
         ' server call.
         If ItemModel IsNot Nothing OrElse StudyMember = Guid.Empty Then
-            Return New ServerReplyContext
+            Return Await GetReplyContext()
         End If
         ' The literal 0 binds to the Int32 mask overload rather than the Guid one, so no ID is
         ' passed and no dependants are requested.
         Return Await GetItemAsync(0)
+    End Function
+
+    ''' <summary>
+    ''' The reply for a call that has nothing to fetch: a new, successful ServerReplyContext.
+    ''' </summary>
+    Private Function GetReplyContext() As Task(Of ServerReplyContext)
+        Return Task.FromResult(New ServerReplyContext)
     End Function
 
     ''' <summary>
