@@ -202,23 +202,6 @@ Partial Public Class GroupMemberViewModel
 
 #End Region
 
-#Region "Load"
-
-    ''' <summary>
-    ''' Loads the linked applicant unless there is no applicant ID or the cached item already
-    ''' carries that ID.
-    ''' </summary>
-    Public Async Function EnsureAuditionApplicant_AuditionApplicantLKLoadedAsync() As Task
-        If AuditionApplicant Is Nothing Then Return
-        ' AuditionApplicant is known to have a value here, so this comparison gives a real
-        ' Boolean.
-        If m_AuditionApplicant_AuditionApplicantLK IsNot Nothing AndAlso
-            m_AuditionApplicant_AuditionApplicantLK.ID = AuditionApplicant Then Return
-
-        Await Task.Run(Async Sub() Await SharedClient.DataProxy.RefreshDataAsync(New LKAuditionApplicantDP(AuditionApplicant_AuditionApplicantLK)))
-    End Function
-
-#End Region
 
 #Region "Loader"
 

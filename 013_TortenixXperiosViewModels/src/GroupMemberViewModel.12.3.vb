@@ -410,7 +410,14 @@ Partial Public Class GroupMemberViewModel
     ''' </summary>
     Public Async Function EnsureAuditionApplicant_AuditionApplicantLKLoadedAsync() As Task
         If AuditionApplicant Is Nothing Then Return
-        Await AuditionApplicant_LookupAsync()
+        ' AuditionApplicant is known to have a value here, so this comparison gives a real
+        ' Boolean.
+        If m_AuditionApplicant_AuditionApplicantLK IsNot Nothing AndAlso
+            m_AuditionApplicant_AuditionApplicantLK.ID = AuditionApplicant Then Return
+
+        Await Task.Run(Async Function()
+                           Await AuditionApplicant_LookupAsync()
+                       End Function)
     End Function
 
 #End Region

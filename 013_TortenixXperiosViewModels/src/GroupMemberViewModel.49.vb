@@ -11,6 +11,13 @@ Imports Tortenix.Xperios.ViewModels.TransferHelpers
 Partial Public Class GroupMemberViewModel
 
   ''' <summary>
+  ''' Loads the debtor lookup for Debtor; with no debtor set there is nothing to load.
+  ''' </summary>
+  Public Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
+    If Me.Debtor.HasValue Then Await Me.LookupDebtor(Me.Debtor.Value)
+  End Function
+
+  ''' <summary>
   ''' Fetches the debtor for Me.Debtor and caches it, unless the cached item already matches. The
   ''' DebtorID argument is not read; the current property value is used.
   ''' </summary>

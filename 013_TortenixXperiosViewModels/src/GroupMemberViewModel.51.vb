@@ -62,7 +62,7 @@ Partial Public Class GroupMemberViewModel
 
     Public Async Function LoadDebtor_DebtorLKAsync() As Task
 
-        If Me.Debtor.HasValue Then Await Me.LookupDebtor(Me.Debtor.Value)
+        Await Me.EnsureDebtor_DebtorLKLoadedAsync()
 
     End Function
 

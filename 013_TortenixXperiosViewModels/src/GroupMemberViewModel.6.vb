@@ -161,43 +161,60 @@ Partial Public Class GroupMemberViewModel
 #Region "Item selected"
 
     ''' <summary>
-    ''' Loads the member's record when it is not held yet, as the other activity view models do.
+    ''' Loading is delegated to the parent item, and its reply is passed through unchanged.
     ''' </summary>
     Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+        Return Await EnsureParentItemLoadedAsync()
+    End Function
+
+    ''' <summary>
+    ''' Loads the pupil-activity record this membership is (the parent item) unless it is held
+    ''' already.
+    ''' </summary>
+    Private Async Function EnsureParentItemLoadedAsync() As Task(Of ServerReplyContext)
         If Me.ItemModel IsNot Nothing Then Return New ServerReplyContext()
         Return Await GetItemAsync(GroupMemberID)
     End Function
 
+    ' The two loads below are the program's copies of these members, as GroupMemberViewModel.50 holds them.
     Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         Return Await GetItemAsync(GroupMemberID, IncludeDependantsMask)
     End Function
 
-    ''' <summary>
-    ''' A successful reply with no model becomes a not-found failure.
-    ''' </summary>
     Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         Me.IncludeDependantsMask = IncludeDependantsMask
+
         If Not Await UpdateRequiredAsync() Then
-            Return New ServerReplyContext()
+            Return New ServerReplyContext
         End If
+
         If ParentCollection Is Nothing Then
             LookupsLoaded = Await LoadLookupsAsync()
         End If
+
         BeforeGetItem()
-        Dim memberReply As ServerModelReplyContext(Of GroupMemberModel) = Await New GroupMemberProxy(UseMaster, False).GetGroupMemberModelAsync(ID)
-        If memberReply.Success Then
-            If memberReply.Model Is Nothing Then
-                memberReply.ResultInformation = ""
-                memberReply.Success = False
-                memberReply.ErrorContext = New ErrorContext(String.Format("GroupMember with ID {0} not found", ID))
-                Return memberReply.ToServerReplyContext()
+
+        Dim rc = Await New GroupMemberProxy(UseMaster, False).GetGroupMemberModelAsync(ID)
+
+        If rc.Success Then
+            ' A successful call with no model is reported as not found.
+            If rc.Model Is Nothing Then
+                rc.ResultInformation = ""
+                rc.Success = False
+                rc.ErrorContext = New ErrorContext(String.Format("GroupMember with ID {0} not found", ID), "", "")
+                Return rc.ToServerReplyContext
             End If
-            ItemModel = memberReply.Model
+
+            ItemModel = rc.Model
+
             Await LoadLinkedTablesAsync()
             Await AfterGetItemAsync()
+
+            ' Cleared last so that loading linked data is not counted as an edit.
             Modified = False
         End If
-        Return memberReply.ToServerReplyContext()
+
+        Return rc.ToServerReplyContext
     End Function
 
 #End Region
@@ -218,17 +235,6 @@ Partial Public Class GroupMemberViewModel
     Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
         Dim SerReply As ServerReplyContext = Await MyBase.SaveDataAsync
         Return SerReply
-    End Function
-
-    ''' <summary>
-    ''' Pushes the saved member into the lookup store, or removes it from there.
-    ''' </summary>
-    Public Async Function UpdateLKDataAsync(GroupMemberProxy As GroupMemberProxy) As Task
-        If Me.ItemModel.WasAddedOrModified() Then
-            Await GroupMemberProxy.UpdateGroupMemberToSyncAsync(True, Me.ItemModel)
-        ElseIf Me.ItemModel.WasDeleted() Then
-            Await GroupMemberProxy.DeleteGroupMemberToSyncAsync(True, GroupMemberID)
-        End If
     End Function
 
 #Region "Lookups"
