@@ -95,8 +95,9 @@ Partial Public MustInherit Class UpdateableViewModel
 
     Public ReadOnly Property DisplayPanelViewModel As IDisplayPanelViewModel Implements IUpdateableViewModel.DisplayPanelViewModel
         Get
-            ' A panel set directly on this view model wins over the root's panel.
-            If Me._displayPanelViewModel IsNot Nothing Then Return Me._displayPanelViewModel
+            ' A panel set directly on this view model wins over the root's panel; a root (its own
+            ' root, as a dialog or a card is made) has only its own.
+            If Me._displayPanelViewModel IsNot Nothing OrElse RootViewModel Is Me Then Return Me._displayPanelViewModel
             Return RootViewModel?.DisplayPanelViewModel
         End Get
     End Property
