@@ -134,4 +134,110 @@ Partial Public Class ContactLedgerViewModelCollection
         Return New ServerReplyContext()
     End Function
 
+    Public Async Function AdvanceRetreatPaymentScheduleAsync(Param As String, DLInvoiceViewModel As DLInvoiceViewModel) As Task(Of ServerReplyContext)
+        Dim SelectedPaymentScheduleViewModel As PaymentScheduleViewModel
+        ' The invoice's PaymentSchedule must match a schedule in its own collection, because the
+        ' next line reads the result directly.
+        SelectedPaymentScheduleViewModel = DLInvoiceViewModel.PaymentScheduleViewModelCollection.VmList.Where(Function(x) x.PaymentSchedule = DLInvoiceViewModel.PaymentSchedule).FirstOrDefault()
+
+        Dim CurrentScheduleLineViewModel As PaymentScheduleLineViewModel = SelectedPaymentScheduleViewModel.PaymentScheduleLineViewModelCollection.CurrentListViewModel
+        ' With no current line, or one with status "S", nothing is moved and no e-mail is sent.
+        If CurrentScheduleLineViewModel Is Nothing OrElse CurrentScheduleLineViewModel.Status = "S" Then
+            BaseViewModel.DisplayErrorMessage("Advance/Retreat Schedule Dates", "Selected Payment is already processed", True)
+            Return New ServerReplyContext
+        End If
+
+        Dim NewScheduleDate As Date = CurrentScheduleLineViewModel.ScheduleDate
+        ' Any Param other than "AdvanceSchedule" is treated as a retreat.
+        If Param = "AdvanceSchedule" Then
+            NewScheduleDate = NewScheduleDate.AddDays(1)
+        Else
+            ' Retreat never moves a date onto or before today. A date already at or before today
+            ' stays as it is, but the later lines are still re-spaced monthly from it.
+            If NewScheduleDate.Date > Now.Date Then
+                NewScheduleDate = NewScheduleDate.AddDays(-1)
+            End If
+        End If
+
+        Dim MonthOffset As Integer = 0
+        ' Only lines dated on or after the current line move, in date order, each one month after
+        ' the last. For example, advancing 10-Mar gives 11-Mar, 11-Apr, 11-May. AddMonths clamps
+        ' to month end, so 31-Jan plus one month becomes 28 or 29-Feb.
+        For Each ScheduleLineViewModel As PaymentScheduleLineViewModel In SelectedPaymentScheduleViewModel.PaymentScheduleLineViewModelCollection.VmList.Where(Function(x) x.ScheduleDate >= CurrentScheduleLineViewModel.ScheduleDate).OrderBy(Function(x) x.ScheduleDate)
+            ' The line's item model is loaded first when missing, before its dates are set.
+            If ScheduleLineViewModel.ItemModel Is Nothing Then
+                Await ScheduleLineViewModel.GetItemAsync(0)
+            End If
+            ScheduleLineViewModel.ScheduleDate = NewScheduleDate.AddMonths(MonthOffset)
+            ' DueDate is kept equal to ScheduleDate on every moved line.
+            ScheduleLineViewModel.DueDate = ScheduleLineViewModel.ScheduleDate
+            MonthOffset += 1
+        Next
+
+        ' Only the in-memory lines are changed here, and the root is flagged modified.
+        Me.RootViewModel.Modified = True
+
+        If XperiosViewModel.CurrentConfiguration.SendPaymentScheduleChangedEmail Then
+            Await Me.SendPaymentScheduleChangedEmailAsync(SelectedPaymentScheduleViewModel)
+        End If
+
+        Return New ServerReplyContext
+    End Function
+    Public Async Function ApplyActionToPaymentScheduleAsync(DLInvoiceViewModel As DLInvoiceViewModel, ScheduleAction As DLInvoiceViewModelCollection.ScheduleActionEnum) As Task(Of ServerReplyContext)
+        Dim result As ServerReplyContext
+
+        Await Me.LoadLookupsAsync()
+
+        ' Actions always allocate across the list, and the change e-mail follows the configuration
+        ' flag.
+        result = Await Me.CreateOrAddToPaymentScheduleAsync(DLInvoiceViewModel, DLInvoiceViewModelCollection.PaymentScheduleAllocationEnum.AllocateAcrossList, XperiosViewModel.CurrentConfiguration.SendPaymentScheduleChangedEmail, ScheduleAction)
+
+        If Not result.Success Then
+            ' A failure is re-titled with this action's name before being returned.
+            result.SetError("Apply Action to Payment Schedule", result, "")
+            Return result.ToServerReplyContext
+        End If
+
+        Me.RootViewModel.Modified = True
+
+        Return New ServerReplyContext
+    End Function
+
+    ''' <summary>
+    ''' The HoldSchedule tool: the schedule is held ("H"), so no payment is taken, and the debtor is
+    ''' sent the held notice.
+    ''' </summary>
+    Private Async Function HoldPaymentScheduleAsync(PaymentScheduleViewModel As PaymentScheduleViewModel) As Task(Of ServerReplyContext)
+        Dim lSR = Await PaymentScheduleViewModel.EnsureItemLoadedAsync()
+        If Not lSR.Success Then Return lSR
+        PaymentScheduleViewModel.Status = "H"
+        RootViewModel.Modified = True
+        Return Await SendPaymentScheduleHeldEmailAsync(PaymentScheduleViewModel)
+    End Function
+
+    ''' <summary>
+    ''' The ReleaseSchedule tool: the schedule is active ("A") again and its unpaid dates that have
+    ''' passed are moved on (ReSchedulePaymentDatesAsync, which sends the changed notice).
+    ''' </summary>
+    Private Async Function ReleasePaymentScheduleAsync(PaymentScheduleViewModel As PaymentScheduleViewModel) As Task(Of ServerReplyContext)
+        Dim lSR = Await PaymentScheduleViewModel.EnsureItemLoadedAsync()
+        If Not lSR.Success Then Return lSR
+        PaymentScheduleViewModel.Status = "A"
+        RootViewModel.Modified = True
+        Return Await ReSchedulePaymentDatesAsync(PaymentScheduleViewModel, True)
+    End Function
+
+    ''' <summary>
+    ''' The ResetSchedule tool, offered for a failed ("F") line after four attempts: the line is
+    ''' pending ("P") again with its attempts cleared, so it is taken once more.
+    ''' </summary>
+    Private Async Function ResetPaymentScheduleLineAsync(PaymentScheduleLineViewModel As PaymentScheduleLineViewModel) As Task(Of ServerReplyContext)
+        Dim lSR = Await PaymentScheduleLineViewModel.EnsureItemLoadedAsync()
+        If Not lSR.Success Then Return lSR
+        PaymentScheduleLineViewModel.Status = "P"
+        PaymentScheduleLineViewModel.Attempts = 0
+        RootViewModel.Modified = True
+        Return New ServerReplyContext
+    End Function
+
 End Class

@@ -12,8 +12,6 @@ Partial Public Class ContactLedgerViewModelCollection
                 Case TabsEnum.SocietyTab
                     If _rootvm.CentreViewModel.SelectedTabIndex = SectionTabsEnum.Invoices Then Return True
 
-        'Save action
-        _tempvm.SaveAction = AddressOf ProcessReAllocateAction
             Case "EmailCreditLink"
                 Return (Await SendPrintCreditEmailAsync(CType(CurrentListViewModel, DLInvoiceViewModel))).ToCommandReplyContext(True)
 

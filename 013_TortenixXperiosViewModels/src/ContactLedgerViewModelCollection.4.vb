@@ -51,6 +51,34 @@ Partial Public Class ContactLedgerViewModelCollection
             Case "ResetLedger"
                 Return (Await ResetLedgerAsync()).ToCommandReplyContext(True)
 
+            Case "AdvanceSchedule", "RetreatSchedule"
+                Return (Await AdvanceRetreatPaymentScheduleAsync(CStr(Param), CType(CurrentListViewModel, DLInvoiceViewModel))).ToCommandReplyContext(True)
+
+            Case "EvenSchedule"
+                Return (Await ApplyActionToPaymentScheduleAsync(CType(CurrentListViewModel, DLInvoiceViewModel), DLInvoiceViewModelCollection.ScheduleActionEnum.EvenOutPaymentSchedule)).ToCommandReplyContext(True)
+
+            Case "ExtendSchedule"
+                Return (Await ApplyActionToPaymentScheduleAsync(CType(CurrentListViewModel, DLInvoiceViewModel), DLInvoiceViewModelCollection.ScheduleActionEnum.ExtendNoOfPayments)).ToCommandReplyContext(True)
+
+            Case "ReduceSchedule"
+                Return (Await ApplyActionToPaymentScheduleAsync(CType(CurrentListViewModel, DLInvoiceViewModel), DLInvoiceViewModelCollection.ScheduleActionEnum.ReduceNoOfPayments)).ToCommandReplyContext(True)
+
+            Case "MonthlySchedule"
+                Return (Await ApplyActionToPaymentScheduleAsync(CType(CurrentListViewModel, DLInvoiceViewModel), DLInvoiceViewModelCollection.ScheduleActionEnum.ChangeToMonthlyPayments)).ToCommandReplyContext(True)
+
+            Case "TermlySchedule"
+                Return (Await ApplyActionToPaymentScheduleAsync(CType(CurrentListViewModel, DLInvoiceViewModel), DLInvoiceViewModelCollection.ScheduleActionEnum.ChangeToTermlyPayments)).ToCommandReplyContext(True)
+
+            Case "HoldSchedule", "ReleaseSchedule"
+                ' The schedule ShowToolBarTool offers the tool for: the payment schedule view's current
+                ' one, else the current invoice's.
+                Dim lPS As PaymentScheduleViewModel = If(IsOnPaymentScheduleView, PaymentScheduleViewModelCollection.CurrentListViewModel, CType(CurrentListViewModel, DLInvoiceViewModel).PaymentScheduleViewModel)
+                If CStr(Param) = "HoldSchedule" Then Return (Await HoldPaymentScheduleAsync(lPS)).ToCommandReplyContext(True)
+                Return (Await ReleasePaymentScheduleAsync(lPS)).ToCommandReplyContext(True)
+
+            Case "ResetSchedule"
+                Return (Await ResetPaymentScheduleLineAsync(CType(CurrentListViewModel, DLInvoiceViewModel).PaymentScheduleViewModel.PaymentScheduleLineViewModelCollection.CurrentListViewModel)).ToCommandReplyContext(True)
+
             Case "BestAllocate"
                 Return (Await BestAllocateAsync()).ToCommandReplyContext(True)
 
@@ -151,6 +179,8 @@ Partial Public Class ContactLedgerViewModelCollection
                                   DisplayContainerViewModel.FlyinPanelShow = False
                               End Sub
 
+        'Save action
+        _tempvm.SaveAction = AddressOf ProcessReAllocateAction
 
         ' The panel is assigned before it is shown, so the flyin opens on this dialog rather than
         ' the previous one.
@@ -162,6 +192,14 @@ Partial Public Class ContactLedgerViewModelCollection
         Return _schrct
 
     End Function
+
+    ''' <summary>
+    ''' The re-allocate dialog's save: hands the dialog shown in the flyin panel to
+    ''' PostReallocationFunction, which posts the reallocation and closes the panel once it is saved.
+    ''' </summary>
+    Private Async Sub ProcessReAllocateAction()
+        Await PostReallocationFunction(CType(DisplayContainerViewModel.FlyinPanel.ViewModel, PostTransactionViewModel))
+    End Sub
 
 #End Region
 

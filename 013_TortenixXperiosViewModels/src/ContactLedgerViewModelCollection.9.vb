@@ -68,6 +68,91 @@ Partial Public Class ContactLedgerViewModelCollection
 
 #Region "Priority Reallocation"
 
+    ''' <summary>
+    ''' Posts the re-allocate dialog: with ReallocateAll the whole posting moves to the chosen invoice;
+    ''' otherwise the amount the chosen option names (as its label shows it) moves by a pair of
+    ''' allocation journals, one taking it off the posting's invoice and one putting it on the chosen
+    ''' one. The ledger is then saved through UpdateListAsync and its totals refreshed.
+    ''' </summary>
+    Private Async Function PostReallocationAsync(PostTransactionViewModel As PostTransactionViewModel) As Task(Of ServerReplyContext)
+        If PostTransactionViewModel Is Nothing Then Throw New ArgumentNullException
+
+        Dim lEx = CheckForBreakAsync()
+
+        Dim lSR As ServerReplyContext = Await lEx
+        If Not lSR.Success Then Return lSR
+
+        Dim lFrom As IContactLedgerViewModel = PostTransactionViewModel.AllocateFromContactLedgerViewModel
+        Dim lTo As DLInvoiceViewModel = PostTransactionViewModel.AllocateToDLInvoiceViewModel
+        Dim lFromInvoice As DLInvoiceViewModel = CType(lFrom, ContactLedgerViewModel).LinkedDLInvoiceViewModel
+        lSR = Await lFrom.EnsureLedgerItemLoadedAsync
+        If Not lSR.Success Then Return lSR
+
+        If PostTransactionViewModel.ReallocateAll Then
+            lFrom.InvoiceTransID = lTo.TransID
+        Else
+            Dim lAmount As Decimal
+            If PostTransactionViewModel.ReallocateOrgBalance Then
+                lAmount = -PostTransactionViewModel.ReallocateOrgBalanceAmt
+            ElseIf lFrom.TransType <> XperiosEnums.TransTypeEnum.Refund OrElse lFrom.TransValue < 0 Then
+                lAmount = PostTransactionViewModel.ReallocateNewBalanceAmt
+            Else
+                lAmount = -PostTransactionViewModel.ReallocateNewBalanceAmt
+            End If
+            ' A journal counts against its invoice's payments as minus its value.
+            For Each lJournal In {New DLJournalModel With {.InvoiceTransID = lFrom.InvoiceTransID, .TransValue = lAmount},
+                                  New DLJournalModel With {.InvoiceTransID = lTo.TransID, .TransValue = -lAmount}}
+                lJournal.TransID = Guid.NewGuid
+                lJournal.TransType = TransTypes.Allocation
+                lJournal.TransDate = Date.Now
+                lJournal.Status = "A"
+                lJournal.Narrative = PostTransactionViewModel.Narrative
+                lJournal.Debtor = lTo.Debtor
+                lJournal.AcademicYear = lTo.AcademicYear
+                lJournal.AcademicYearTerm = lTo.AcademicYearTerm
+                Dim lJournalViewModel As New DLJournalViewModel(Me, True, lJournal)
+            Next
+        End If
+
+        lSR = Await UpdateListAsync()
+        If Not lSR.Success Then Return lSR
+
+        lTo.RaisePropertyChanged("RelatedTransactions")
+        lTo.RefreshInvoiceSummaryValues()
+        If lFromInvoice IsNot Nothing Then
+            lFromInvoice.RaisePropertyChanged("RelatedTransactions")
+            lFromInvoice.RefreshInvoiceSummaryValues()
+        End If
+        RefreshDebtorSummaryValues()
+        RaisePropertyChanged("FilteredLedgerList")
+        RaisePropertyChanged("UnallocatedAmount_Formatted")
+        RaisePropertyChanged("OutstandingAmount_Formatted")
+        Return lSR
+    End Function
+
+    ''' <summary>
+    ''' Looks for a break in the ledger's allocations: a posting allocated to an invoice the ledger
+    ''' does not hold. Each such invoice is looked up by its TransID, so both invoices a reallocation
+    ''' changes stand in the ledger; the first failed lookup is returned.
+    ''' </summary>
+    Private Async Function CheckForBreakAsync() As Task(Of ServerReplyContext)
+        For Each lPosting In VmList.OfType(Of ContactLedgerViewModel).Where(Function(x) x.TransType <> TransTypes.Invoice AndAlso x.InvoiceTransID <> Guid.Empty AndAlso x.LinkedDLInvoiceViewModel Is Nothing).ToList
+            Dim lSR = Await GetLookupInvoiceByTransIDAsync(lPosting.InvoiceTransID)
+            If Not lSR.Success Then Return lSR
+        Next
+        Return New ServerReplyContext
+    End Function
+
+    Private Async Function PostReallocationFunction(parameters As PostTransactionViewModel) As Task
+        If parameters.UpdateInProgress = True Then Return
+        parameters.UpdateInProgress = True
+        Dim loadResponse = Await PostReallocationAsync(parameters)
+        ' A failed reallocation leaves the panel open and shows no message.
+        If loadResponse.Success = True Then
+            Me.DisplayContainerViewModel.FlyinPanelShow = False
+        End If
+        parameters.UpdateInProgress = False
+    End Function
 #End Region
 
 #End Region

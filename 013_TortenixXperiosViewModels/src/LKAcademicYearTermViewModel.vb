@@ -295,6 +295,16 @@ Public Class LKAcademicYearTermViewModel
         End Get
     End Property
 
+    ''' <summary>
+    ''' A term whose last day has passed takes no more allocations: the termly and monthly payment
+    ''' plans (ContactLedgerViewModelCollection.AmendPaymentScheduleAsync) count only the open ones.
+    ''' </summary>
+    Public ReadOnly Property AllocationClosed As Boolean
+        Get
+            Return ToDate < Date.Today
+        End Get
+    End Property
+
     Public ReadOnly Property BreakFromDate As Date? Implements ILKAcademicYearTermViewModel.BreakFromDate
         Get
             If Bootstrapper.IsDesignMode = True OrElse LKAcademicYearTermModel Is Nothing Then

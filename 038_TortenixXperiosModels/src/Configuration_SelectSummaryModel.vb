@@ -218,6 +218,18 @@ Public Class Configuration_SelectSummaryModel
     Public Property NoOfTerms As Integer
 
     ''' <summary>
+    ''' The number of the term today falls in: the year from StartAcademicYearMonth split evenly into
+    ''' NoOfTerms (with three terms from September, September to December is term 1, May to August
+    ''' term 3). The termly payment plan starts from it.
+    ''' </summary>
+    Public ReadOnly Property CurrentAcademicYearTerm As Byte
+        Get
+            Dim MonthsIntoYear = (Date.Today.Month - StartAcademicYearMonth + 12) Mod 12
+            Return CByte(MonthsIntoYear * NoOfTerms \ 12 + 1)
+        End Get
+    End Property
+
+    ''' <summary>
     ''' Process Absence Notifications Property
     ''' </summary>
     <DataMember>

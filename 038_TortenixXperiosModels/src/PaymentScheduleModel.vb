@@ -157,7 +157,7 @@ Public Class PaymentScheduleModel
   End Class
 
   ''' <summary>
-  ''' Values are not contiguous (1, 2, 4, 11, 12, 13, 15) and all fit the Byte property. The
+  ''' Values are not contiguous (1, 2, 3, 4, 11, 12, 13, 15) and all fit the Byte property. The
   ''' numbers are stored, so the gaps and values must stay as they are.
   ''' </summary>
   Public Enum InvoiceTypeEnum
@@ -175,6 +175,8 @@ Public Class PaymentScheduleModel
     TermlyInvoice = 2
     <Description("School Invoice")>
     SchoolInvoice = 4
+    <Description("Weekly Direct Debit")>
+    WeeklyDirectDebit = 3
 
   End Enum
 
