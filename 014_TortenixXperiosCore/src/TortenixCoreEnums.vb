@@ -2169,12 +2169,13 @@ Public Class TortenixCoreEnums
         Edit = ViewModeEnum.EditMode
     End Enum
 
+    ''' <summary>The debtor ledger's TransType codes of each row type (DebtorsManager.TransTypeAbbrv's).</summary>
     Public Enum TransactionTypesEnum
-        Invoice = 0
-        InvoiceLine = 1
-        Journal = 2
-        Receipt = 3
-        Refund = 4
+        Invoice = 110
+        InvoiceLine = 115
+        Journal = 810
+        Receipt = 520
+        Refund = 560
     End Enum
 
     Public Enum ViewActionsEnum

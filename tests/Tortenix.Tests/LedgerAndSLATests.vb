@@ -1,0 +1,307 @@
+Imports System.IO
+Imports System.Runtime.Remoting.Messaging
+Imports System.Runtime.Remoting.Proxies
+Imports System.Threading
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.ViewModels
+Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
+Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
+Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
+Imports Xunit
+
+' The ledger's and the SLA list's restored jobs (issue 16) through 013's view models against the
+' data server's stand-in (stubs/DataServer): a debtor's contact card opened on its ledger, whose
+' toolbar keys reach ContactLedgerViewModelCollection, and a school's SLA chosen in its list. The
+' state a picked database leaves is set up as DatabaseManagerViewModel sets it (as
+' ViewModelDataTests does); the views are stand-ins that take nothing (WPF does not run here).
+<Collection("LocalDatabase")>
+Public Class LedgerAndSLATests
+    Implements IDisposable
+
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-ledger-" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly Server As StandInServer
+    Private ReadOnly RunBackgroundThreads As Boolean = Bootstrapper.RunBackgroundThreads
+    Private ReadOnly IsDesignMode As Boolean = Bootstrapper.IsDesignMode
+    Private ReadOnly Customer As New CustomerModel With {.CustomerID = Guid.NewGuid, .CustomerNo = 400000 + New Random().Next(1, 99999), .APIKey0 = Guid.NewGuid}
+    Private ReadOnly Platform As New TestPlatform
+
+    Public Sub New()
+        Server = New StandInServer(Path.Combine(Folder, "server"))
+        Tortenix.Core.BaseProxy.InternetConnection = True
+        ProxyHelper.DataProxyAssembly = GetType(CreditReasonProxy).Assembly
+        Bootstrapper.IsDesignMode = False
+        Bootstrapper.Bind(Of IErrorLogProxy, ErrorLogProxy)()
+        Bootstrapper.Bind(Of Tortenix.Core.ICommandFactory)(New TestCommands)
+        Bootstrapper.Bind(Of Tortenix.Xperios.Core.ICommandFactory)(New TestCommands)
+        Bootstrapper.Bind(Of IViewLoader)(CType(New TestViews().GetTransparentProxy(), IViewLoader))
+        Bootstrapper.RunBackgroundThreads = False
+        Bootstrapper.PlatformHelper = CType(Platform.GetTransparentProxy(), IPlatformHelper)
+        XperiosViewModel.DatabaseManagerViewModel = New DatabaseManagerViewModel
+        XperiosViewModel.ConsoleViewModel = New ConsoleViewModel
+        XperiosViewModel.CurrentConfiguration = New Configuration_SelectSummaryModel With {.StartAcademicYearMonth = 9, .NoOfTerms = 3, .FinalInstallmentDue = 14, .EducationSystem = ConfigurationModel.EducationSystemEnum.English}
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        LocalDatabase.CloseConnections().Wait(10000)
+        Bootstrapper.RunBackgroundThreads = RunBackgroundThreads
+        Bootstrapper.IsDesignMode = IsDesignMode
+        Bootstrapper.PlatformHelper = Nothing
+        Server.Dispose()
+        Try
+            Directory.Delete(Folder, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+
+    Private Async Function PickDatabaseAsync() As Task
+        Using Master As New CustomerProxy(True)
+            Dim Saved = Await Master.UpdateCustomerModelAsync(Customer)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        ProxyHelper.CustomerNo = Customer.CustomerNo
+        ProxyHelper.CustomerAPIKey = Customer.APIKey0.ToString.ToUpper
+        XperiosViewModel.CurrentCustomerModel = Customer
+        XperiosViewModel.CurrentUserModel = New UserModel With {.UserID = Guid.NewGuid, .LicenceAllocated = True, .ContactModel = New ContactModel With {.ContactID = Guid.NewGuid}, .UserRightModels = New List(Of UserRightModel)}
+        Dim Contact As New ZendevioContactViewModel With {.ZendevioContactModel = New ZendevioContactModel}
+        Contact.ZendevioID = Guid.NewGuid
+        XperiosViewModel.ZendevioContactViewModel = Contact
+        LocalDatabase.LocalDatabasePath = Path.Combine(Folder, "cache")
+        LocalDatabase.IsMobile = False
+        LocalDatabase.ForceResync = False
+        Dim Opened = Await LocalDatabase.OpenLocalDatabase(Customer.CustomerNo, False)
+        Assert.True(Opened.Success, Opened.ErrorContext?.Message)
+        LocalDatabase.IsNewDatabase = False
+        XperiosViewModel.DatabaseManagerViewModel.FirstSyncOfThisSession = True
+    End Function
+
+    ''' <summary>
+    ''' One pass of the sync loop the console starts, stopped as CloseDatabaseAsync stops it.
+    ''' </summary>
+    Private Async Function SyncOnceAsync() As Task
+        Dim Before = LocalDatabase.GetLastSyncDateTime().ReplyObject
+        LocalDatabase.CancellationTokenSource = New CancellationTokenSource
+        Dim Manager = XperiosViewModel.DatabaseManagerViewModel
+        Dim Syncing = Manager.ManageDatabaseSyncAsync(Sub(TableName, TableProgress, SyncProgress, Complete)
+                                                      End Sub)
+        Dim Deadline = Date.Now.AddSeconds(60)
+        Do Until LocalDatabase.GetLastSyncDateTime().ReplyObject > Before AndAlso Not LocalDatabase.SyncInProgress
+            Assert.True(Date.Now < Deadline, "The sync did not finish")
+            If Syncing.IsCompleted Then Assert.Fail("The sync loop ended: " & If(Syncing.IsFaulted, Syncing.Exception.ToString, Syncing.Result.ErrorContext?.Message))
+            Await Task.Delay(100)
+        Loop
+        LocalDatabase.CancellationTokenSource.Cancel()
+        Manager.AbortWorkerProcesses = True
+        Await Syncing
+    End Function
+
+    ''' <summary>
+    ''' The current academic year (from StartAcademicYearMonth) with its three terms stored on the server.
+    ''' </summary>
+    Private Async Function StoreAcademicYearAsync() As Task(Of AcademicYearModel)
+        Dim Start = XperiosViewModel.AcademicYearStart
+        Dim Year As New AcademicYearModel With {.AcademicYear = Guid.NewGuid, .AcademicYearNo = Start.Year, .AcademicYearDsc = $"{Start.Year}/{Start.Year + 1}", .DefaultFirstSession = Start, .DefaultSessions = 10}
+        Using Proxy As New AcademicYearProxy
+            Dim Saved = Await Proxy.UpdateAcademicYearModelAsync(Year)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Dim Terms = Enumerable.Range(0, 3).Select(Function(No) New AcademicYearTermModel With {.AcademicYearTerm = Guid.NewGuid, .AcademicYear = Year.AcademicYear, .TermNo = CByte(No + 1),
+            .AcademicYearTermDsc = "Term " & (No + 1), .FromDate = Start.AddMonths(4 * No), .ToDate = Start.AddMonths(4 * No + 4).AddDays(-1), .DefaultFirstSession = Start.AddMonths(4 * No), .DefaultSessions = 10}).ToList()
+        Using Proxy As New AcademicYearTermProxy
+            Dim Saved = Await Proxy.UpdateAcademicYearTermModelListAsync(Terms)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Return Year
+    End Function
+
+    ''' <summary>
+    ''' The ledger's other tables, empty, as a customer's database holds them (the stand-in makes a
+    ''' table when it is first read), so the sync brings them into the cache the ledger reads.
+    ''' </summary>
+    Private Shared Async Function OpenLedgerTablesAsync() As Task
+        Dim Replies As New List(Of ServerReplyContext)
+        Using Proxy As New CardTransactionProxy
+            Replies.Add(Await Proxy.GetCardTransactionModelListAsync())
+        End Using
+        Using Proxy As New DLAdjustmentProxy
+            Replies.Add(Await Proxy.GetDLAdjustmentModelAsync(Guid.Empty))
+        End Using
+        Using Proxy As New DLRefundProxy
+            Replies.Add(Await Proxy.GetDLRefundModelListAsync())
+        End Using
+        Using Proxy As New DLJournalProxy
+            Replies.Add(Await Proxy.GetDLJournalModelListAsync())
+        End Using
+        Using Proxy As New PaymentScheduleProxy
+            Replies.Add(Await Proxy.GetPaymentScheduleModelListAsync())
+        End Using
+        Using Proxy As New PaymentScheduleLineProxy
+            Replies.Add(Await Proxy.GetPaymentScheduleLineModelListAsync())
+        End Using
+        Using Proxy As New DepositProxy
+            Replies.Add(Await Proxy.GetDepositModelListAsync())
+        End Using
+        For Each Reply In Replies
+            Assert.True(Reply.Success, Reply.ErrorContext?.Message)
+        Next
+    End Function
+
+    ''' <summary>
+    ''' The contact card as the console opens it from its list (DisplayContainerViewModel.SelectRecordCardAsync):
+    ''' in the console's container, its own root, the contact's record loaded and its parts set up.
+    ''' </summary>
+    Private Async Function OpenContactCardAsync(ContactID As Guid) As Task(Of ContactViewModel)
+        Dim Card As New ContactViewModel
+        Dim Container As New DisplayContainerViewModel With {.MainDisplayPanel = New DisplayPanelViewModel}
+        Card.SetDisplayContainerViewModel(Container)
+        Card.SetRootViewModel(Card)
+        Container.MainDisplayPanel.ViewModel = Card
+        Card.InitialiseViewModel()
+        Dim Loaded = Await Card.GetItemAsync(ContactID)
+        Assert.True(Loaded.Success, Loaded.ErrorContext?.Message)
+        Loaded = Await Card.InitialiseDataloadAsync()
+        Assert.True(Loaded.Success, Loaded.ErrorContext?.Message)
+        Return Card
+    End Function
+
+    ''' <summary>
+    ''' Presses a toolbar button of the card (its MenuBarButtonCommand, as the view's button does) and
+    ''' waits until its command has run.
+    ''' </summary>
+    Private Shared Async Function ToolbarAsync(Card As IRecordCardBaseViewModel, Key As String) As Task
+        CType(Card.MenuBarButtonCommand, Action(Of Object))(Key)
+        Dim Deadline = Date.Now.AddSeconds(30)
+        Do While CType(Card, BaseViewModel).ExecutingCommand
+            Assert.True(Date.Now < Deadline, Key & " did not finish")
+            Await Task.Delay(50)
+        Loop
+    End Function
+
+    <Fact>
+    Public Async Function ReAllocatedReceiptIsSavedOnTheInvoiceChosenInTheDialog() As Task
+        Await PickDatabaseAsync()
+        Await StoreAcademicYearAsync()
+        Dim Debtor As New ContactModel With {.ContactName = "Sam Reid", .Individual = True, .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategoryDebtor}
+        Using Proxy As New ContactProxy
+            Assert.True((Await Proxy.UpdateContactModelAsync(Debtor)).Success)
+        End Using
+        Using Proxy As New DebtorProxy
+            Assert.True((Await Proxy.UpdateDebtorModelAsync(New DebtorModel With {.Debtor = Debtor.ContactID, .ContactModel = Debtor})).Success)
+        End Using
+        Dim Autumn As New DLInvoiceModel With {.TransNo = 1, .Debtor = Debtor.ContactID, .TransValue = 120, .Status = "N", .InvoiceHeading = "Autumn lessons"}
+        Dim Spring As New DLInvoiceModel With {.TransNo = 2, .Debtor = Debtor.ContactID, .TransValue = 90, .Status = "N", .InvoiceHeading = "Spring lessons"}
+        Using Proxy As New DLInvoiceProxy
+            Assert.True((Await Proxy.UpdateDLInvoiceModelListAsync(New List(Of DLInvoiceModel) From {Autumn, Spring})).Success)
+        End Using
+        Dim Paid As New DLReceiptModel With {.TransID = Guid.NewGuid, .TransNo = 7, .TransType = 520, .Debtor = Debtor.ContactID, .TransValue = 90, .Status = "A", .InvoiceTransID = Autumn.TransID}
+        Using Proxy As New DLReceiptProxy
+            Assert.True((Await Proxy.UpdateDLReceiptModelListAsync(New List(Of DLReceiptModel) From {Paid})).Success)
+        End Using
+        Await OpenLedgerTablesAsync()
+        Await SyncOnceAsync()
+
+        ' The card's ledger tab lists the debtor's postings; the receipt is chosen and ReAllocate pressed.
+        Dim Card = Await OpenContactCardAsync(Debtor.ContactID)
+        Card.SelectedTabIndex = ContactLedgerViewModelCollection.TabsEnum.TabPosts
+        Await Card.TabIndexChangedAsync(ContactLedgerViewModelCollection.TabsEnum.TabPosts)
+        Card.DebtorViewModel.SelectedTabIndex = DebtorViewModel.TabIndexEnum.TabLedger
+        Await Card.DebtorViewModel.TabIndexChangedAsync(DebtorViewModel.TabIndexEnum.TabLedger)
+        Dim Ledger = Card.ContactLedgerViewModelCollection
+        Await Ledger.SetCurrentListItemAsync(Ledger.VmList.Single(Function(x) x.TransID = Paid.TransID))
+        ' The card's lookups of tables this database holds no rows of (the cache has no such table)
+        ' have reported their errors; the job starts from a clean list.
+        Platform.Clear()
+        Await ToolbarAsync(Card, "ReAllocate")
+
+        ' The dialog takes the whole receipt to the spring invoice, and its save posts it.
+        Dim Dialog = CType(Card.DisplayContainerViewModel.FlyinPanel.ViewModel, PostTransactionViewModel)
+        Assert.True(Card.DisplayContainerViewModel.FlyinPanelShow)
+        Dialog.AllocateToDLInvoiceViewModel = CType(Ledger.InvoiceList.Single(Function(x) x.TransID = Spring.TransID), DLInvoiceViewModel)
+        Dialog.SaveAction.Invoke()
+        Dim Deadline = Date.Now.AddSeconds(30)
+        Do While Card.DisplayContainerViewModel.FlyinPanelShow
+            Assert.True(Date.Now < Deadline, "The reallocation was not posted: " & String.Join("; ", Platform.Errors))
+            Await Task.Delay(50)
+        Loop
+
+        Using Proxy As New DLReceiptProxy
+            Dim Stored = Await Proxy.GetDLReceiptModelAsync(Paid.TransID)
+            Assert.True(Stored.Success, Stored.ErrorContext?.Message)
+            Assert.Equal(Spring.TransID, Stored.Model.InvoiceTransID)
+        End Using
+        Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
+    End Function
+
+    ''' <summary>
+    ''' The platform's UI calls (030's PlatformHelper in the program): error messages are kept, plain
+    ''' messages pass and questions are answered Yes; any other call throws NotSupportedException.
+    ''' </summary>
+    Private Class TestPlatform
+        Inherits RealProxy
+
+        Public ReadOnly Errors As New Concurrent.ConcurrentQueue(Of String)
+
+        Public Sub New()
+            MyBase.New(GetType(IPlatformHelper))
+        End Sub
+
+        Public Sub Clear()
+            Dim Shown As String = Nothing
+            While Errors.TryDequeue(Shown)
+            End While
+        End Sub
+
+        Public Overrides Function Invoke(Message As IMessage) As IMessage
+            Dim Method = CType(Message, IMethodCallMessage)
+            Dim Result As Object = Nothing
+            Select Case Method.MethodName
+                Case NameOf(IPlatformHelper.DisplayErrorMessage)
+                    Errors.Enqueue(Method.Args(0) & ": " & If(TryCast(Method.Args(1), IErrorContext)?.Message, If(TryCast(Method.Args(1), Exception)?.Message, Method.Args(1))))
+                Case NameOf(IPlatformHelper.DisplayMessage)
+                Case NameOf(IPlatformHelper.InvokeUI)
+                    CType(Method.Args(0), Action).Invoke()
+                Case NameOf(IPlatformHelper.Question)
+                    Result = If(Method.ArgCount = 2, CObj(True), CObj(1))
+                Case NameOf(IPlatformHelper.QuestionAsync)
+                    Result = If(Method.ArgCount = 2, CObj(Task.FromResult(True)), CObj(Task.FromResult(1)))
+                Case Else
+                    Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
+            End Select
+            Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' The views (030's ViewLoader in the program): none is made here.
+    ''' </summary>
+    Private Class TestViews
+        Inherits RealProxy
+
+        Public Sub New()
+            MyBase.New(GetType(IViewLoader))
+        End Sub
+
+        Public Overrides Function Invoke(Message As IMessage) As IMessage
+            Dim Method = CType(Message, IMethodCallMessage)
+            Return New ReturnMessage(Nothing, Nothing, 0, Method.LogicalCallContext, Method)
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' The command factory (030's GenericCommand in the program): a command is its action.
+    ''' </summary>
+    Private Class TestCommands
+        Implements Tortenix.Core.ICommandFactory, Tortenix.Xperios.Core.ICommandFactory
+
+        Public Function CreateCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements Tortenix.Core.ICommandFactory.CreateCommandInstance, Tortenix.Xperios.Core.ICommandFactory.CreateCommandInstance
+            Return action
+        End Function
+
+        Public Function CreateTextChangedCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements Tortenix.Core.ICommandFactory.CreateTextChangedCommandInstance, Tortenix.Xperios.Core.ICommandFactory.CreateTextChangedCommandInstance
+            Return action
+        End Function
+    End Class
+
+End Class
