@@ -234,6 +234,53 @@ Public Class LedgerAndSLATests
         Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
     End Function
 
+    <Fact>
+    Public Async Function TermlyScheduleKeyPlansOnePaymentForEachOpenTerm() As Task
+        Await PickDatabaseAsync()
+        Dim Year = Await StoreAcademicYearAsync()
+        Dim Debtor As New ContactModel With {.ContactName = "Ana Lopes", .Individual = True, .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategoryDebtor}
+        Using Proxy As New ContactProxy
+            Assert.True((Await Proxy.UpdateContactModelAsync(Debtor)).Success)
+        End Using
+        Using Proxy As New DebtorProxy
+            Assert.True((Await Proxy.UpdateDebtorModelAsync(New DebtorModel With {.Debtor = Debtor.ContactID, .ContactModel = Debtor})).Success)
+        End Using
+        ' A yearly invoice of 120 paid by a monthly plan of two pending payments.
+        Dim Plan As New PaymentScheduleModel With {.Debtor = Debtor.ContactID, .AcademicYear = Year.AcademicYear, .InstallmentOption = "M", .Status = "A"}
+        Using Proxy As New PaymentScheduleProxy
+            Assert.True((Await Proxy.UpdatePaymentScheduleModelListAsync(New List(Of PaymentScheduleModel) From {Plan})).Success)
+        End Using
+        Using Proxy As New PaymentScheduleLineProxy
+            Assert.True((Await Proxy.UpdatePaymentScheduleLineModelListAsync(Enumerable.Range(1, 2).Select(Function(n) New PaymentScheduleLineModel With {
+                .PaymentSchedule = Plan.PaymentSchedule, .Amount = 60, .Status = "P", .DueDate = Date.Today.AddMonths(n), .ScheduleDate = Date.Today.AddMonths(n)}).ToList())).Success)
+        End Using
+        Dim Fees As New DLInvoiceModel With {.TransNo = 3, .Debtor = Debtor.ContactID, .TransValue = 120, .Status = "N", .InvoiceHeading = "Lessons", .AcademicYear = Year.AcademicYear, .PaymentSchedule = Plan.PaymentSchedule}
+        Using Proxy As New DLInvoiceProxy
+            Assert.True((Await Proxy.UpdateDLInvoiceModelListAsync(New List(Of DLInvoiceModel) From {Fees})).Success)
+        End Using
+        Await OpenLedgerTablesAsync()
+        Await SyncOnceAsync()
+
+        ' The card's payment schedule tab: the plan chosen (its lines load), then the invoice, and TermlySchedule pressed.
+        Dim Card = Await OpenContactCardAsync(Debtor.ContactID)
+        Card.SelectedTabIndex = ContactLedgerViewModelCollection.TabsEnum.TabPosts
+        Await Card.TabIndexChangedAsync(ContactLedgerViewModelCollection.TabsEnum.TabPosts)
+        Card.DebtorViewModel.SelectedTabIndex = DebtorViewModel.TabIndexEnum.TabPaymentSchedule
+        Await Card.DebtorViewModel.TabIndexChangedAsync(DebtorViewModel.TabIndexEnum.TabPaymentSchedule)
+        Dim Ledger = Card.ContactLedgerViewModelCollection
+        Dim Schedules = Ledger.PaymentScheduleViewModelCollection
+        Await Schedules.SetCurrentListItemAsync(Schedules.VmList.Single(Function(x) x.PaymentSchedule = Plan.PaymentSchedule))
+        Await Ledger.SetCurrentListItemAsync(Ledger.InvoiceList.Single(Function(x) x.TransID = Fees.TransID))
+        Platform.Clear()
+        Await ToolbarAsync(Card, "TermlySchedule")
+
+        ' The invoice's plan: three terms are open (the year's first term holds today), so the 120
+        ' is paid as 40 a term, the two monthly payments changed and one added.
+        Dim Schedule = CType(Ledger.CurrentListViewModel, DLInvoiceViewModel).PaymentScheduleViewModel
+        Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
+        Assert.Equal({40D, 40D, 40D}, Schedule.PaymentScheduleLineViewModelCollection.VmList.Where(Function(x) x.ItemModel Is Nothing OrElse Not x.ItemModel.IsDeleted).Select(Function(x) x.Amount).ToArray())
+    End Function
+
     ''' <summary>
     ''' The platform's UI calls (030's PlatformHelper in the program): error messages are kept, plain
     ''' messages pass and questions are answered Yes; any other call throws NotSupportedException.
