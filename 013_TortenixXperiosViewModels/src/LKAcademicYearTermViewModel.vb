@@ -296,6 +296,16 @@ Public Class LKAcademicYearTermViewModel
     End Property
 
     ''' <summary>
+    ''' The number of the academic year the term starts in (as SLAViewModel.FinancialYear gives its
+    ''' year's number).
+    ''' </summary>
+    Public ReadOnly Property FinancialYear As Integer
+        Get
+            Return XperiosViewModel.GetAcademicYearNo(FromDate)
+        End Get
+    End Property
+
+    ''' <summary>
     ''' A term whose last day has passed takes no more allocations: the termly and monthly payment
     ''' plans (ContactLedgerViewModelCollection.AmendPaymentScheduleAsync) count only the open ones.
     ''' </summary>

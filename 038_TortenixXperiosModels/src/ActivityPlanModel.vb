@@ -259,6 +259,30 @@ Public Class ActivityPlanModel
     End Sub
 
 
+    ''' <summary>
+    ''' The kinds of plan an SLA gathers (ActivityPlanViewModel.ActivityPlanType, from the plan's
+    ''' service type).
+    ''' </summary>
+    Public Class ActivityPlanTypeEnum
+        Public Const Hire As String = "H"
+        Public Const PurchaseAgreement As String = "P"
+        Public Const Tuition As String = "T"
+    End Class
+
+    Public Class ActivityPlanStatus
+        Public Const NotApplicable_Inactive As String = "I"
+    End Class
+
+    ''' <summary>
+    ''' NotApplicable_Inactive once the plan's EndDate has passed, "" while it runs.
+    ''' </summary>
+    Public ReadOnly Property Status As String
+        Get
+            Return If(EndDate.HasValue AndAlso EndDate.Value < Date.Today, ActivityPlanStatus.NotApplicable_Inactive, "")
+        End Get
+    End Property
+
+
 #Region "SQLite"
 
     ''' <summary>

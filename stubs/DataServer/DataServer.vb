@@ -205,13 +205,14 @@ Partial Public Class DataServer
     ''' The table of a record or list model that has no GetCreateSQLite (the configuration, one record
     ''' on the server; a contact activity's attachments), which no local cache holds, so it goes into
     ''' no tblSyncTables: a column for each of
-    ''' the model's own properties, keyed on the one named as the model, and the columns that every
+    ''' the model's own properties but its dependant lists (which {Model}DependantsMask brings from
+    ''' their own tables), keyed on the one named as the model, and the columns that every
     ''' GetCreateSQLite ends with.
     ''' </summary>
     Private Shared Function GetCreateFromProperties(ModelType As Type) As List(Of String)
         Dim Name = ModelType.Name.Substring(0, ModelType.Name.Length - "Model".Length)
         Dim Columns = ModelType.GetProperties(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly).
-            Where(Function(p) p.CanWrite AndAlso p.GetIndexParameters().Length = 0).
+            Where(Function(p) p.CanWrite AndAlso p.GetIndexParameters().Length = 0 AndAlso Not GetType(IList).IsAssignableFrom(p.PropertyType)).
             Select(Function(p) $"[{p.Name}]" & If(p.Name = Name, " Primary Key", ""))
         Return New List(Of String) From {$"CREATE TABLE tbl{Name}({String.Join(", ", Columns)}, [Archive], [RecordDeleted] NOT NULL, [ModifiedDateTime], [LastSyncDateTime])"}
     End Function

@@ -118,9 +118,9 @@ Public Class LedgerAndSLATests
 
     ''' <summary>
     ''' The ledger's other tables, empty, as a customer's database holds them (the stand-in makes a
-    ''' table when it is first read), so the sync brings them into the cache the ledger reads.
+    ''' table when it is first read), so the sync brings them into the cache the card reads.
     ''' </summary>
-    Private Shared Async Function OpenLedgerTablesAsync() As Task
+    Private Shared Async Function OpenCardTablesAsync() As Task
         Dim Replies As New List(Of ServerReplyContext)
         Using Proxy As New CardTransactionProxy
             Replies.Add(Await Proxy.GetCardTransactionModelListAsync())
@@ -149,17 +149,18 @@ Public Class LedgerAndSLATests
     End Function
 
     ''' <summary>
-    ''' The contact card as the console opens it from its list (DisplayContainerViewModel.SelectRecordCardAsync):
-    ''' in the console's container, its own root, the contact's record loaded and its parts set up.
+    ''' The contact card as the console opens it for a row of its list (DisplayContainerViewModel.SelectRecordCardAsync):
+    ''' in the console's container, made from the row, its record loaded and its parts set up.
     ''' </summary>
-    Private Async Function OpenContactCardAsync(ContactID As Guid) As Task(Of ContactViewModel)
+    Private Async Function OpenContactCardAsync(Contact As ContactModel) As Task(Of ContactViewModel)
+        Dim Row As New LKContactViewModel With {.LKContactModel = New LKContactModel With {.ContactID = Contact.ContactID, .ContactName = Contact.ContactName, .ContactCategory = Contact.ContactCategory}}
         Dim Card As New ContactViewModel
         Dim Container As New DisplayContainerViewModel With {.MainDisplayPanel = New DisplayPanelViewModel}
         Card.SetDisplayContainerViewModel(Container)
         Card.SetRootViewModel(Card)
         Container.MainDisplayPanel.ViewModel = Card
-        Card.InitialiseViewModel()
-        Dim Loaded = Await Card.GetItemAsync(ContactID)
+        Card.RecordCardViewModelCreate(Row, New MenuItem With {.ItemKey = "Contact", .ItemClass = "Contact", .ItemType = MenuCommandType.RecordCard})
+        Dim Loaded = Await Card.LoadSelectedRecordCardAsync()
         Assert.True(Loaded.Success, Loaded.ErrorContext?.Message)
         Loaded = Await Card.InitialiseDataloadAsync()
         Assert.True(Loaded.Success, Loaded.ErrorContext?.Message)
@@ -199,11 +200,11 @@ Public Class LedgerAndSLATests
         Using Proxy As New DLReceiptProxy
             Assert.True((Await Proxy.UpdateDLReceiptModelListAsync(New List(Of DLReceiptModel) From {Paid})).Success)
         End Using
-        Await OpenLedgerTablesAsync()
+        Await OpenCardTablesAsync()
         Await SyncOnceAsync()
 
         ' The card's ledger tab lists the debtor's postings; the receipt is chosen and ReAllocate pressed.
-        Dim Card = Await OpenContactCardAsync(Debtor.ContactID)
+        Dim Card = Await OpenContactCardAsync(Debtor)
         Card.SelectedTabIndex = ContactLedgerViewModelCollection.TabsEnum.TabPosts
         Await Card.TabIndexChangedAsync(ContactLedgerViewModelCollection.TabsEnum.TabPosts)
         Card.DebtorViewModel.SelectedTabIndex = DebtorViewModel.TabIndexEnum.TabLedger
@@ -258,11 +259,11 @@ Public Class LedgerAndSLATests
         Using Proxy As New DLInvoiceProxy
             Assert.True((Await Proxy.UpdateDLInvoiceModelListAsync(New List(Of DLInvoiceModel) From {Fees})).Success)
         End Using
-        Await OpenLedgerTablesAsync()
+        Await OpenCardTablesAsync()
         Await SyncOnceAsync()
 
         ' The card's payment schedule tab: the plan chosen (its lines load), then the invoice, and TermlySchedule pressed.
-        Dim Card = Await OpenContactCardAsync(Debtor.ContactID)
+        Dim Card = Await OpenContactCardAsync(Debtor)
         Card.SelectedTabIndex = ContactLedgerViewModelCollection.TabsEnum.TabPosts
         Await Card.TabIndexChangedAsync(ContactLedgerViewModelCollection.TabsEnum.TabPosts)
         Card.DebtorViewModel.SelectedTabIndex = DebtorViewModel.TabIndexEnum.TabPaymentSchedule
@@ -279,6 +280,69 @@ Public Class LedgerAndSLATests
         Dim Schedule = CType(Ledger.CurrentListViewModel, DLInvoiceViewModel).PaymentScheduleViewModel
         Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
         Assert.Equal({40D, 40D, 40D}, Schedule.PaymentScheduleLineViewModelCollection.VmList.Where(Function(x) x.ItemModel Is Nothing OrElse Not x.ItemModel.IsDeleted).Select(Function(x) x.Amount).ToArray())
+    End Function
+
+    <Fact>
+    Public Async Function SLAChosenOnTheSchoolCardTagsTheBookingsOfItsHirePlans() As Task
+        Await PickDatabaseAsync()
+        Dim Year = Await StoreAcademicYearAsync()
+        Dim School As New ContactModel With {.ContactName = "Hill Primary", .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategorySchool}
+        Using Proxy As New ContactProxy
+            Assert.True((Await Proxy.UpdateContactModelAsync(School)).Success)
+        End Using
+        Using Proxy As New SchoolProxy
+            Assert.True((Await Proxy.UpdateSchoolModelAsync(New SchoolModel With {.SchoolID = School.ContactID, .ContactModel = School})).Success)
+        End Using
+        ' A hire plan at the school (an organisation resource hire) and a booking made for its activity this year.
+        Dim Hire As New ServiceTypeModel With {.ServiceType = Guid.NewGuid, .ServiceTypeDsc = "Instrument hire", .ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.OrganisationResourceHire}
+        Using Proxy As New ServiceTypeProxy
+            Assert.True((Await Proxy.UpdateServiceTypeModelAsync(Hire)).Success)
+        End Using
+        Dim Plan As New ActivityPlanModel With {.ActivityPlanDsc = "Violin hire", .ServiceType = Hire.ServiceType, .SchoolID = School.ContactID, .VenueID = School.ContactID, .Activity = Guid.NewGuid, .StartDate = XperiosViewModel.AcademicYearStart}
+        Using Proxy As New ActivityProxy
+            Assert.True((Await Proxy.UpdateActivityModelAsync(New ActivityModel With {.Activity = Plan.Activity, .ActivityDsc = "Violin"})).Success)
+        End Using
+        Using Proxy As New ActivityPlanProxy
+            Assert.True((Await Proxy.UpdateActivityPlanModelAsync(Plan)).Success)
+        End Using
+        ' The plan list's other tables, empty, as the ledger's are (OpenCardTablesAsync).
+        Using Proxy As New ActivityGroupProxy
+            Assert.True((Await Proxy.GetActivityGroupModelListAsync()).Success)
+        End Using
+        Using Proxy As New DebtorProxy
+            Assert.True((Await Proxy.GetDebtorModelListAsync()).Success)
+        End Using
+        Dim Booking As New BookingModel With {.BookingRef = "HP-1", .Debtor = School.ContactID}
+        Using Proxy As New BookingProxy(False)
+            Assert.True((Await Proxy.UpdateBookingModelAsync(Booking)).Success)
+        End Using
+        Using Proxy As New BookingLineProxy
+            Assert.True((Await Proxy.UpdateBookingLineModelAsync(New BookingLineModel With {.BookingID = Booking.BookingID, .AcademicYear = Year.AcademicYear, .ActivityID = Plan.Activity, .ServiceType = Hire.ServiceType})).Success)
+        End Using
+        Dim Agreement As New SLAModel With {.ContactID = School.ContactID, .AcademicYear = Year.AcademicYear}
+        Using Proxy As New SLAProxy
+            Assert.True((Await Proxy.UpdateSLAModelAsync(Agreement)).Success)
+        End Using
+        Await OpenCardTablesAsync()
+        Await SyncOnceAsync()
+
+        ' The school's SLAs as its SLA tab lists them (ActivityPlanViewModelCollection.LoadSLAsAsync),
+        ' and this year's chosen, which loads what it relates to.
+        Dim Card = Await OpenContactCardAsync(School)
+        Dim Plans = Card.ActivityPlanViewModelCollection
+        Assert.True((Await Plans.LoadSLAsAsync(School.ContactID)).Success)
+        Await Plans.SLAViewModelCollection.SetCurrentListItemAsync(Plans.SLAViewModelCollection.VmList.Single(Function(x) x.SLA = Agreement.SLA))
+
+        Dim PlanShown = Plans.VmList.Single(Function(x) x.ActivityPlan = Plan.ActivityPlan)
+        Dim Deadline = Date.Now.AddSeconds(30)
+        Do Until PlanShown.ActivityPlanDetailViewModel.ActivityPlanAgreementViewModel.BookingViewModelCollection IsNot Nothing
+            Assert.True(Date.Now < Deadline, "The SLA's bookings were not loaded: " & String.Join(" | ", Platform.Errors))
+            Await Task.Delay(50)
+        Loop
+        Dim Listed = Assert.Single(PlanShown.ActivityPlanDetailViewModel.ActivityPlanAgreementViewModel.BookingViewModelCollection)
+        Assert.Equal(Booking.BookingID, Listed.BookingID)
+        Assert.Equal(Agreement.SLA, Listed.SLA)
+        Assert.Equal("Y", Listed.SetupTypeCode)
     End Function
 
     ''' <summary>
