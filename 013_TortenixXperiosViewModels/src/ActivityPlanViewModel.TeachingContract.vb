@@ -8,20 +8,11 @@ Partial Public Class ActivityPlanViewModel
     Friend YearCollectionAcademicYear As Guid?
 
     ''' <summary>
-    ''' The academic year chosen in the plan's collection: the year a teacher's dashboard shows.
-    ''' </summary>
-    Public ReadOnly Property AcademicYear As LKAcademicYearViewModel
-        Get
-            Return ParentCollection?.LKAcademicYearViewModel
-        End Get
-    End Property
-
-    ''' <summary>
     ''' True once the plan's years of that academic year are loaded; a change of year loads them again.
     ''' </summary>
     Public ReadOnly Property AcademicYearCollectionLoaded As Boolean
         Get
-            Return AcademicYear IsNot Nothing AndAlso YearCollectionAcademicYear.HasValue AndAlso YearCollectionAcademicYear.Value = AcademicYear.ID
+            Return AcademicYear <> Guid.Empty AndAlso YearCollectionAcademicYear.HasValue AndAlso YearCollectionAcademicYear.Value = AcademicYear
         End Get
     End Property
 
