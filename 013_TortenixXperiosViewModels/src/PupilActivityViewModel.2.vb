@@ -1,4 +1,4 @@
-Imports System.ComponentModel
+﻿Imports System.ComponentModel
 Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
@@ -189,9 +189,15 @@ Partial Public MustInherit Class PupilActivityViewModel
 
   ''' <summary>
   ''' This returns a task. Callers must await it and check the returned ServerReplyContext before
-  ''' relying on the loaded values.
+  ''' relying on the loaded values. The activity's record is read when none is held yet, then its
+  ''' list's lookups; the kinds that load more call this as their base.
   ''' </summary>
-  Public MustOverride Function EnsurePupilActivityItemLoadedAsync() As Task(Of ServerReplyContext) Implements IPupilActivityViewModel.EnsurePupilActivityItemLoadedAsync
+  Public Overridable Async Function EnsurePupilActivityItemLoadedAsync() As Task(Of ServerReplyContext) Implements IPupilActivityViewModel.EnsurePupilActivityItemLoadedAsync
+    If ItemModelBase IsNot Nothing Then Return New ServerReplyContext
+    Dim Reply = Await GetItemAsync()
+    If Reply.Success AndAlso ParentCollection IsNot Nothing Then Await ParentCollection.LoadLookupsAsync()
+    Return Reply
+  End Function
 
 
   Public MustOverride ReadOnly Property ActivityDsc As String Implements IPupilActivityViewModel.ActivityDsc

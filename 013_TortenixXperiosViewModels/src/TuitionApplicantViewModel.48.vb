@@ -463,7 +463,7 @@ Public Partial Class TuitionApplicantViewModel
     End Function
 
     Public Overrides Async Function EnsurePupilActivityItemLoadedAsync() As Task(Of ServerReplyContext)
-        Return Await EnsureItemLoadedAsync()
+        Return Await MyBase.EnsurePupilActivityItemLoadedAsync()
 
     End Function
 
