@@ -491,6 +491,7 @@ Partial Public Class CentreViewModel
         Me.IncludeContact = IncludeContact
         ' The contact view model shares this card's root and parent.
         If IncludeContact Then Me.ContactViewModel = New ContactViewModel(RootViewModel, ParentViewModel, ComplexViewModel)
+        Me.DefineDependantViewModels()
         Me.InitialiseViewModel()
     End Sub
 

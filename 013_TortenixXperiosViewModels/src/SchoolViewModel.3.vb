@@ -200,6 +200,7 @@ Partial Public Class SchoolViewModel
         ' ContactViewModel.ContactName whenever neither GetDisplayName nor a lookup view model
         ' gives a name.
         If IncludeContact Then Me.ContactViewModel = New ContactViewModel(RootViewModel, ParentViewModel, ComplexViewModel)
+        DefineDependantViewModels()
         InitialiseViewModel()
     End Sub
 #End Region

@@ -35,6 +35,7 @@ Partial Public Class TeacherViewModel
         If IncludeContact Then
             ContactViewModel = New ContactViewModel(RootViewModel, ParentViewModel, ComplexViewModel)
         End If
+        DefineDependantViewModels()
         Call InitialiseViewModel()
     End Sub
 

@@ -487,6 +487,7 @@ Partial Public Class UserViewModel
         End If
 
         ' Initialisation runs last, after the root, parent, flags and contact are in place.
+        Me.DefineDependantViewModels()
         Me.InitialiseViewModel()
 
     End Sub
