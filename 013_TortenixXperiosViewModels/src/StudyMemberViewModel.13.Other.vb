@@ -87,28 +87,5 @@ Partial Public Class StudyMemberViewModel
 
         Return src
     End Function
-    Public Overrides Async Function EnsurePupilActivityItemLoadedAsync() As Task(Of ServerReplyContext)
-        Dim src As ServerReplyContext
-        ' When Study is not loaded, the study is fetched by Study_StudyID into LKStudyViewModel.
-        ' Otherwise the study's own lookup is reused.
-        If Study Is Nothing Then
-            src = Await Client.GetFromKeyAsync(Study_StudyID, LKStudyViewModel, True)
-            If IsNothing(src) Or src.Success = False Then
-                Return src
-            End If
-        Else
-            LKStudyViewModel = Study.LKStudyViewModel
-        End If
-
-        ' The enrolment record is fetched on every call, and base loading runs only after both
-        ' fetches succeed.
-        src = Await Client.GetFromKeyAsync(Study_OwnerTypeID, LKStudyMemberViewModel)
-        If IsNothing(src) Or src.Success = False Then
-            Return src
-        End If
-        src = Await MyBase.EnsurePupilActivityItemLoadedAsync()
-
-        Return src
-    End Function
 
 End Class

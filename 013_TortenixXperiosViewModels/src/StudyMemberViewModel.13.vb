@@ -454,12 +454,44 @@ Partial Public Class StudyMemberViewModel
         End Select
     End Sub
 
-    ''' <summary>
-    ''' The item and the parent's lookups load through LoadAsync, as for the other pupil activities.
-    ''' </summary>
     Public Overrides Async Function EnsurePupilActivityItemLoadedAsync() As Task(Of ServerReplyContext)
-        Return Await LoadAsync()
+        Dim src As ServerReplyContext
+        ' When the study's lookup is not loaded, the study is fetched by its key into LKStudyViewModel.
+        ' Otherwise the study's own lookup is reused.
+        If Study_StudyLK Is Nothing Then
+            src = Await LKStudyViewModel.EnsureItemLoadedAsync(Study)
+            If IsNothing(src) Or src.Success = False Then
+                Return src
+            End If
+        Else
+            LKStudyViewModel = Study_StudyLK
+        End If
+
+        ' The enrolment's lookup row is fetched when it holds none, and base loading runs only after
+        ' both fetches succeed.
+        src = Await LKStudyMemberViewModel.EnsureItemLoadedAsync(StudyMember)
+        If IsNothing(src) Or src.Success = False Then
+            Return src
+        End If
+        src = Await MyBase.EnsurePupilActivityItemLoadedAsync()
+
+        Return src
     End Function
+
+    ''' <summary>
+    ''' The study the member belongs to, as EnsurePupilActivityItemLoadedAsync loads it: the list's
+    ''' study lookup where it holds one, else the study read by its key.
+    ''' </summary>
+    Public Property LKStudyViewModel As LKStudyViewModel
+        Get
+            If m_LKStudyViewModel Is Nothing Then m_LKStudyViewModel = New LKStudyViewModel
+            Return m_LKStudyViewModel
+        End Get
+        Set(value As LKStudyViewModel)
+            m_LKStudyViewModel = value
+        End Set
+    End Property
+    Private m_LKStudyViewModel As LKStudyViewModel
 
     Protected Friend Overrides Async Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput))
         Return Await ParentCollection.CalculateValue_ItemsAsync(Me, SelectedStudy, AcademicYearTerm)
