@@ -77,21 +77,6 @@ Partial Public Class HireViewModel
     End Property
     Private m_CentreSummary_IsExpanded As Boolean
 
-    Public Async Function LoadHireRemissionEvidenceAsync() As Task(Of ServerReplyContext)
-
-        ' A new collection replaces any earlier one on each call. Evidence rows are matched from
-        ' this RemissionApplicationID to the evidence "ID".
-        RemissionEvidenceViewModelCollection = New RemissionEvidenceViewModelCollection(Me,
-                                                                                      "uftPupilRemissionApplication",
-                                                                                      NameOf(BaseModelDataSet.tblRemissionEvidence),
-                                                                                      NameOf(RemissionApplicationID),
-                                                                                      "ID")
-
-        Dim operation = Await RemissionEvidenceViewModelCollection.LoadAsync(ApplyViewForUser:=True)
-
-        Return operation
-    End Function
-
     Private Async Function LoadLookupSchoolAsync() As Task(Of ServerReplyContext)
         Return Await TeacherViewModel.LoadLookupSchoolAsync()
     End Function

@@ -460,7 +460,14 @@ Partial Public Class HireViewModel
     End Function
 
     Public Async Function LoadHireRemissionEvidenceAsync() As Task(Of ServerReplyContext)
-        Return Await LoadEvidenceAsync()
+
+        ' A new collection replaces any earlier one on each call. Evidence rows are matched from
+        ' this HireID to the evidence's HireID.
+        RemissionEvidenceViewModelCollection = New RemissionEvidenceViewModelCollection(RootViewModel, Me)
+
+        Dim operation = Await RemissionEvidenceViewModelCollection.GetItemsByHireIDAsync(HireID)
+
+        Return operation
     End Function
 
     Public Async Function LoadHireAsync() As Task(Of ServerReplyContext)
