@@ -338,6 +338,9 @@ Partial Public Class GroupMemberViewModel
                 Return LKList?.Where(Function(x) x.Archive = False AndAlso DirectCast(CType(x, Object), ILKActivityRateViewModel).ActivityRateType = "G" AndAlso
                     (DirectCast(CType(x, Object), ILKActivityRateViewModel).ActivityRateChargeBasis <> "Y" OrElse (LKServiceTypeViewModel IsNot Nothing AndAlso LKServiceTypeViewModel.InvoiceFrequency = "Y"))).ToList
 
+            Case NameOf(Remission)
+                ' Only non-archived remissions of the group type are offered.
+                Return LKList.Where(Function(x) x.Archive = False AndAlso (CType(x, ILKRemissionViewModel).ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.GroupMembership) <> 0).ToList
             Case Else
                 ' All other lookups use the base filtering.
                 Return MyBase.FilterLookup(LKName, LKList)
@@ -404,17 +407,46 @@ Partial Public Class GroupMemberViewModel
     Public Overrides Async Function EnsurePupilActivityItemLoadedAsync() As Task(Of ServerReplyContext)
         ' BeforeGetItem must come first so the item load uses mask 1.
         BeforeGetItem()
-        Return Await EnsureItemLoadedAsync()
+        Return Await LoadLKActivityItemAsync(NameOf(LKGroupMemberViewModel))
     End Function
 
     ''' <summary>
-    ''' Reloads the member's group evidence list.
+    ''' Send the member a reinvite email, define a new inviation date and set the members status to RI
     ''' </summary>
-    Public Overloads Async Function LoadLookupGroupEvidenceAsync() As Task(Of ServerReplyContext)
-        If Me.GroupEvidenceViewModelCollection Is Nothing Then
-            Me.GroupEvidenceViewModelCollection = New GroupEvidenceViewModelCollection(Me.RootViewModel, Me)
+    ''' <returns>ServerReplyContext</returns>
+    Public Async Function ReInviteAsync(ByVal ServiceType_ServiceTypeLK As LKServiceTypeModel, ByVal GroupDsc As String) As Task(Of ServerReplyContext)
+
+        ' The invitation command runs only when the member lookup, group and pupil are all
+        ' present. Otherwise a failure reply is returned and nothing is sent.
+        If LKGroupMemberViewModel IsNot Nothing AndAlso GroupViewModel IsNot Nothing AndAlso PupilViewModel IsNot Nothing Then
+            Return Await LKGroupMemberViewModel.ExecuteGlobalCommandAsync(LK_GroupMemberCommand_SendGroupInvitation, ServiceType_ServiceTypeLK, GroupDsc)
+
         End If
-        Return Await Me.GroupEvidenceViewModelCollection.GetItemsByGroupMemberIDAsync(Me.GroupMemberID, True)
+        Return New ServerReplyContext(False)
+
+    End Function
+
+    Public Overloads Async Function LoadLookupGroupEvidenceAsync() As Task(Of ServerReplyContext)
+
+        Dim tcs As New TaskCompletionSource(Of ServerReplyContext)()
+
+        ReloadVm("LUGroupEvidenceList", tcs)
+
+        Return Await tcs.Task
+
+    End Function
+
+    ''' <summary>
+    ''' Send the member an Audition email, that prompts for a boolean success response
+    ''' </summary>
+    ''' <returns>ServerReplyContext</returns>
+    Protected Friend Async Function SendAuditionInviteEmailAsync(AuditionDsc As String) As Task(Of ServerReplyContext)
+        ' The audition command has the same precondition as the re-invite, with the same failure
+        ' reply when it is not met.
+        If LKGroupMemberViewModel IsNot Nothing AndAlso GroupViewModel IsNot Nothing AndAlso PupilViewModel IsNot Nothing Then
+            Return Await LKGroupMemberViewModel.ExecuteGlobalCommandAsync(LK_GroupMemberCommand_SendGroupAuditionInvitation, AuditionDsc)
+        End If
+        Return New ServerReplyContext(False)
     End Function
 
 
@@ -436,22 +468,88 @@ Partial Public Class GroupMemberViewModel
 
 #Region "Start Date"
 
-    ''' <summary>
-    ''' Opens start-date editing: the new start date begins at the current one, once the member's
-    ''' record is loaded.
-    ''' </summary>
     Public Async Function DefineEditStartDateAsync() As Task(Of ServerReplyContext)
-        If Me.ItemModel Is Nothing Then
-            Dim results = Await Me.EnsureItemLoadedAsync()
-            If Not results.Success Then Return results
+
+        ' On failure the command's reply is passed back. On success it is replaced by a plain
+        ' success reply.
+        Dim result = Await LKGroupMemberViewModel.ExecuteGlobalCommandAsync(LK_GroupMemberCommand_DefineStartDate)
+        If result.Success Then
+
+        Else
+            Return result
         End If
-        If Me.StartDate.HasValue Then Me.NewStartDate = Me.StartDate.Value
-        Return New ServerReplyContext
+
+
+        Return New ServerReplyContext(True)
     End Function
+
 
 #End Region
 
 #Region "Diary"
+
+    Public Async Function LoadPupilDiaryAsync() As Task(Of ServerReplyContext)
+        ' The mask is 1 + 2 + 4 + 8 = 15, all four bits, where a plain item load uses only 1.
+        Return Await LoadLKActivityItemAsync(NameOf(LKGroupMemberViewModel), 1 + 2 + 4 + 8)
+    End Function
+
+    Public Async Function ReschedulePupilDiaryAsync() As Task(Of ServerReplyContext)
+        ' The diary is reloaded with the full mask before rescheduling. If that load fails, its
+        ' reply is returned and the reschedule command is never sent.
+        Dim loadResult As ServerReplyContext = Await LoadPupilDiaryAsync()
+
+        If loadResult.Success Then
+            Return Await LKGroupMemberViewModel.ExecuteGlobalCommandAsync(LK_GroupMemberCommand_ReschedulePupilDiary)
+        Else
+            Return loadResult
+        End If
+
+    End Function
+
+    ''' <summary>
+    ''' Loads the activity's record for the lookup of that name (by the lookup's ID) when none is held,
+    ''' with the dependants the mask asks (IncludeDependantsMask, as BeforeGetItem leaves it, when
+    ''' none is given). The record is bit 1; any bit above it reads the pupil's diary again, the
+    ''' member's own entries of its list's diary (PupilDiaryViewModels).
+    ''' </summary>
+    Private Async Function LoadLKActivityItemAsync(LKName As String, Optional IncludeDependantsMask As Integer? = Nothing) As Task(Of ServerReplyContext)
+        Dim Mask As Integer = If(IncludeDependantsMask, Me.IncludeDependantsMask)
+        Dim Reply As New ServerReplyContext
+        If ItemModel Is Nothing Then
+            Dim LK As ILKBaseViewModel = CallByName(Me, LKName, CallType.Get)
+            Reply = Await GetItemAsync(LK.ID, Mask)
+            If Not Reply.Success Then Return Reply
+        End If
+        If (Mask And Not 1) = 0 OrElse ParentCollection?.DiaryViewModelCollection Is Nothing Then Return Reply
+
+        Dim Diary = ParentCollection.DiaryViewModelCollection
+        For Each Entry In Diary.VmList.Where(Function(x) x.Owner = ActivityID).ToList()
+            Diary.VmList.Remove(Entry)
+        Next
+        Dim DiaryReply = Await Diary.GetItemsByOwnerAsync(ActivityID)
+        If Not DiaryReply.Success Then Return DiaryReply.ToServerReplyContext
+        IsPupilDiaryLoaded = True
+        RaisePropertyChanged(NameOf(PupilDiaryViewModels))
+        Return Reply
+    End Function
+
+    ''' <summary>
+    ''' Reads the member's list of that name again and completes Reloaded with the reply: the
+    ''' LUGroupEvidenceList is its group evidence.
+    ''' </summary>
+    Private Async Sub ReloadVm(VmName As String, Reloaded As TaskCompletionSource(Of ServerReplyContext))
+        Try
+            Select Case VmName
+                Case "LUGroupEvidenceList"
+                    If GroupEvidenceViewModelCollection Is Nothing Then GroupEvidenceViewModelCollection = New GroupEvidenceViewModelCollection(RootViewModel, Me)
+                    Reloaded.SetResult(Await GroupEvidenceViewModelCollection.GetItemsByGroupMemberIDAsync(GroupMemberID, True))
+                Case Else
+                    Throw New ArgumentOutOfRangeException(NameOf(VmName), VmName, "No list of that name")
+            End Select
+        Catch ex As Exception
+            Reloaded.SetException(ex)
+        End Try
+    End Sub
 
 #End Region
 

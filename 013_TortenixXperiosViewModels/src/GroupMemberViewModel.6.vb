@@ -121,11 +121,14 @@ Partial Public Class GroupMemberViewModel
 
     ''' <summary>
     ''' Returns Nothing when LKViewModel is Nothing, and throws InvalidCastException if it holds a
-    ''' different lookup type.
+    ''' different lookup type. The lookup runs its commands (ExecuteGlobalCommandAsync) on the card
+    ''' that reads it.
     ''' </summary>
     ReadOnly Property LKGroupMemberViewModel As LKGroupMemberViewModel
         Get
-            Return CType(LKViewModel, LKGroupMemberViewModel)
+            Dim LK = CType(LKViewModel, LKGroupMemberViewModel)
+            If LK IsNot Nothing Then LK.GroupMemberViewModel = Me
+            Return LK
         End Get
     End Property
 

@@ -76,7 +76,7 @@ Partial Public Class PupilActivityViewModelCollection
     ''' salutation, on-behalf text, narrative, close date (left out when Nothing), portal link,
     ''' business name, reply address, telephone. Returns False when the recipient holds no address.
     ''' </summary>
-    Private Async Function SendPupilActivityEmailAsync(PupilActivityViewModel As IPupilActivityViewModel, ToDebtor As Boolean, Subject As String, MessageContentType As MessageContentTemplateModel.MessageContentTypeEnum, LinkType As CommunicationInfoModel.CommunicationLinkTypeEnum, CloseDate As String) As Task(Of Boolean)
+    Friend Async Function SendPupilActivityEmailAsync(PupilActivityViewModel As IPupilActivityViewModel, ToDebtor As Boolean, Subject As String, MessageContentType As MessageContentTemplateModel.MessageContentTypeEnum, LinkType As CommunicationInfoModel.CommunicationLinkTypeEnum, CloseDate As String) As Task(Of Boolean)
 
         Dim RecipientID As Guid
         Dim Email As String
