@@ -241,7 +241,7 @@ Partial Public Class ActivityPlanViewModelCollection
                             ' Only entries for this year that carry a task result block
                             ' deletion. A made-up entry or one already in a processed pay
                             ' claim stops the command.
-                            For Each sb In DiaryViewModelCollection.VmList.Where(Function(dv) dv.ActivityPlanYear = pa.ActivityPlanYear AndAlso dv.TaskResult IsNot Nothing)
+                            For Each sb In DiaryViewModelCollection.VmList.Where(Function(dv) dv.ActivityPlanYear = pa.ActivityPlanYear AndAlso dv.TaskResult <> Guid.Empty)
                                 'ok these records are locked away as they are made up or what
                                 If sb.MadeUp Then
                                     DisplayMessage("Delete Activity", "This Activity has diary entries that have an assigned Task Result and a scheduled Makeup - Please remove these before deleting this activity")

@@ -16,7 +16,8 @@ Partial Public Class ActivityPlanYearViewModel
       'First find the Task PupilActivity that we can use as the originator of the Diary.    
       Dim PupilActivityViewModelDictionary As Dictionary(Of Guid, IPupilActivityViewModel)
       ' The dictionary key depends on the service category: the group member for training,
-      ' the applicant for examinations, otherwise the pupil activity's own key. The pupil lookup further down uses
+      ' the applicant for examinations, otherwise the pupil activity's own key (its lookup row's,
+      ' the row the link list holds, as a tuition place's TuitionApplicant). The pupil lookup further down uses
       ' the diary Owner as the key, so Owner must hold the same kind of ID. Only view models with
       ' at least one link entry are included, and a duplicate key makes ToDictionary throw before
       ' any diary is handled.
@@ -34,7 +35,7 @@ Partial Public Class ActivityPlanYearViewModel
       Else
         PupilActivityViewModelDictionary = (From PupilActivityViewModel In ActivityPlanViewModel.PupilActivityViewModelCollection.VmList
                                             Where PupilActivityViewModel.LKTaskViewModelCollection.VmList.Count > 0).Select(Function(PAVM) CType(PAVM, IPupilActivityViewModel)) _
-                                                                                                                                    .ToDictionary(Function(PAVM) PAVM.ActivityID,
+                                                                                                                                    .ToDictionary(Function(PAVM) PAVM.LKViewModel.ID,
                                                                                                                                                   Function(PAVM) PAVM)
       End If
       Dim DiaryCount As Integer = 0

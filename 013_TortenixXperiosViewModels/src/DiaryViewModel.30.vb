@@ -225,12 +225,13 @@ Partial Public Class DiaryViewModel
 #Region "Properties - Additional"
 
     ''' <summary>
-    ''' The entry has been put on its owner's calendar (CommitDiaryChanges gives it a calendar);
-    ''' Delete Makeup works on the entries that are not yet.
+    ''' The entry was inserted here (a new record, not yet saved). Delete Makeup works on the
+    ''' stored entries: it loads each one's record, refuses a make-up already paid and marks the
+    ''' make-ups deleted for the save.
     ''' </summary>
     Public ReadOnly Property MacIdInserted As Boolean
         Get
-            Return Not String.IsNullOrEmpty(OwningCalendarId)
+            Return ItemModel IsNot Nothing AndAlso ItemModel.IsAdded
         End Get
     End Property
 

@@ -389,7 +389,7 @@ Partial Public Class TuitionApplicantViewModel
     ''' Attach adds this instance to ParentCollection.VmList; an unattached instance never touches
     ''' the collection's Modified flag.
     ''' </summary>
-    Public Sub New(ByVal ParentCollection As TuitionApplicantViewModelCollection, ByVal Attach As Boolean, ByVal ItemModel As IBaseModel, Optional ByVal LKViewModel As ILKBaseViewModel = Nothing, Optional ByVal ComplexViewModel As Boolean = False)
+    Public Sub New(ByVal ParentCollection As PupilActivityViewModelCollection, ByVal Attach As Boolean, ByVal ItemModel As IBaseModel, Optional ByVal LKViewModel As ILKBaseViewModel = Nothing, Optional ByVal ComplexViewModel As Boolean = False)
 
         MyBase.New()
 
