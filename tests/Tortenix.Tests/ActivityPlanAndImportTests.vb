@@ -1,0 +1,371 @@
+Imports System.IO
+Imports System.Runtime.Remoting.Messaging
+Imports System.Runtime.Remoting.Proxies
+Imports System.Threading
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.ViewModels
+Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
+Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
+Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
+Imports Xunit
+
+' Issue 16's activity plan jobs through 013's view models against the data server's stand-in
+' (stubs/DataServer), with the state a picked database leaves set up as DatabaseManagerViewModel
+' sets it (as ViewModelDataTests does): a school's card and its schedule
+' (ActivityPlanViewModelCollection), where a plan is added and committed through the schedule's own
+' command keys, and pupils are added to a diarised plan through its Add Pupil dialog (whose list a
+' pupil sheet import fills). The sheet itself is read by 030's SpreadsheetImportViewModel, whose
+' base class holds a WPF control field, so it does not load under Mono.
+<Collection("LocalDatabase")>
+Public Class ActivityPlanAndImportTests
+    Implements IDisposable
+
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-plan-" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly Server As StandInServer
+    Private ReadOnly RunBackgroundThreads As Boolean = Bootstrapper.RunBackgroundThreads
+    Private ReadOnly IsDesignMode As Boolean = Bootstrapper.IsDesignMode
+    Private ReadOnly Customer As New CustomerModel With {.CustomerID = Guid.NewGuid, .CustomerNo = 400000 + New Random().Next(1, 99999), .APIKey0 = Guid.NewGuid}
+    Private ReadOnly Platform As New TestPlatform
+    Private ReadOnly UIThreadContext As SynchronizationContext = Bootstrapper.UIThread_Context
+    ' What SeedSchoolAsync stores: this academic year, the service type, activity and ledger code.
+    Private ThisYear As AcademicYearModel
+    Private ServiceTypeID, ActivityID, LedgerCodeID As Guid
+
+    Public Sub New()
+        Server = New StandInServer(Path.Combine(Folder, "server"))
+        Tortenix.Core.BaseProxy.InternetConnection = True
+        ProxyHelper.DataProxyAssembly = GetType(CreditReasonProxy).Assembly
+        Bootstrapper.IsDesignMode = False
+        Bootstrapper.Bind(Of IErrorLogProxy, ErrorLogProxy)()
+        Bootstrapper.RunBackgroundThreads = False
+        Bootstrapper.PlatformHelper = CType(Platform.GetTransparentProxy(), IPlatformHelper)
+        ' The UI thread's context (WPF's dispatcher in the program) that the view models post to.
+        Bootstrapper.UIThread_Context = New SynchronizationContext
+        XperiosViewModel.DatabaseManagerViewModel = New DatabaseManagerViewModel
+        XperiosViewModel.ConsoleViewModel = New ConsoleViewModel
+        XperiosViewModel.CurrentConfiguration = New Configuration_SelectSummaryModel With {.StartAcademicYearMonth = 9, .EducationSystem = ConfigurationModel.EducationSystemEnum.English}
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        LocalDatabase.CloseConnections().Wait(10000)
+        Bootstrapper.RunBackgroundThreads = RunBackgroundThreads
+        Bootstrapper.IsDesignMode = IsDesignMode
+        Bootstrapper.PlatformHelper = Nothing
+        Bootstrapper.UIThread_Context = UIThreadContext
+        Server.Dispose()
+        Try
+            Directory.Delete(Folder, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+
+    Private Async Function PickDatabaseAsync() As Task
+        Using Master As New CustomerProxy(True)
+            Dim Saved = Await Master.UpdateCustomerModelAsync(Customer)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        ProxyHelper.CustomerNo = Customer.CustomerNo
+        ProxyHelper.CustomerAPIKey = Customer.APIKey0.ToString.ToUpper
+        XperiosViewModel.CurrentCustomerModel = Customer
+        XperiosViewModel.CurrentUserModel = New UserModel With {.UserID = Guid.NewGuid, .LicenceAllocated = True, .ContactModel = New ContactModel With {.ContactID = Guid.NewGuid}, .UserRightModels = New List(Of UserRightModel)}
+        Dim Contact As New ZendevioContactViewModel With {.ZendevioContactModel = New ZendevioContactModel}
+        Contact.ZendevioID = Guid.NewGuid
+        XperiosViewModel.ZendevioContactViewModel = Contact
+        LocalDatabase.LocalDatabasePath = Path.Combine(Folder, "cache")
+        LocalDatabase.IsMobile = False
+        LocalDatabase.ForceResync = False
+        Dim Opened = Await LocalDatabase.OpenLocalDatabase(Customer.CustomerNo, False)
+        Assert.True(Opened.Success, Opened.ErrorContext?.Message)
+        LocalDatabase.IsNewDatabase = False
+        XperiosViewModel.DatabaseManagerViewModel.FirstSyncOfThisSession = True
+    End Function
+
+    ''' <summary>
+    ''' Awaits a step of the job, failing with its name if it does not end within a minute.
+    ''' </summary>
+    Private Shared Async Function Within(Of T)(Name As String, Work As Task(Of T)) As Task(Of T)
+        Dim Ended = Await Task.WhenAny(Work, Task.Delay(TimeSpan.FromSeconds(60)))
+        Assert.True(Ended Is Work, Name & " did not finish")
+        Return Await Work
+    End Function
+
+    ''' <summary>
+    ''' One pass of the sync loop the console starts, stopped as CloseDatabaseAsync stops it.
+    ''' </summary>
+    Private Async Function SyncOnceAsync() As Task
+        Dim Before = LocalDatabase.GetLastSyncDateTime().ReplyObject
+        LocalDatabase.CancellationTokenSource = New CancellationTokenSource
+        Dim Manager = XperiosViewModel.DatabaseManagerViewModel
+        Dim Syncing = Manager.ManageDatabaseSyncAsync(Sub(TableName, TableProgress, SyncProgress, Complete)
+                                                      End Sub)
+        Dim Deadline = Date.Now.AddSeconds(60)
+        Do Until LocalDatabase.GetLastSyncDateTime().ReplyObject > Before AndAlso Not LocalDatabase.SyncInProgress
+            Assert.True(Date.Now < Deadline, "The sync did not finish")
+            If Syncing.IsCompleted Then Assert.Fail("The sync loop ended: " & If(Syncing.IsFaulted, Syncing.Exception.ToString, Syncing.Result.ErrorContext?.Message))
+            Await Task.Delay(100)
+        Loop
+        LocalDatabase.CancellationTokenSource.Cancel()
+        Manager.AbortWorkerProcesses = True
+        Await Syncing
+    End Function
+
+    ''' <summary>
+    ''' The cache's tables, as the first sync of a whole database leaves them (the stand-in holds
+    ''' only the tables these tests write): each proxy of 039 makes its own local table.
+    ''' </summary>
+    Private Shared Sub CreateLocalTables()
+        For Each ProxyType In GetType(ContactProxy).Assembly.GetTypes().Where(Function(t) t.IsClass AndAlso Not t.IsAbstract AndAlso t.GetConstructor(Type.EmptyTypes) IsNot Nothing)
+            Dim Validate = ProxyType.GetMethod("ValidateLocalTable", Type.EmptyTypes)
+            If Validate Is Nothing Then Continue For
+            Using Proxy = CType(Activator.CreateInstance(ProxyType), IDisposable)
+                Dim Made = CType(Validate.Invoke(Proxy, Nothing), ServerReplyContext)
+                Assert.True(Made.Success, ProxyType.Name & ": " & Made.ErrorContext?.Message)
+            End Using
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The rows a school's schedule needs: the school, this academic year with its terms, and a
+    ''' school tuition service type, an activity and a ledger code.
+    ''' </summary>
+    Private Async Function SeedSchoolAsync() As Task(Of ContactModel)
+        Dim School As New ContactModel With {.ContactID = Guid.NewGuid, .ContactName = "Hill Street Primary", .ContactCategory = XperiosEnums.ContactCategoryEnum.School}
+        Using Proxy As New ContactProxy
+            Dim Saved = Await Proxy.UpdateContactModelAsync(School)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Dim YearNo = XperiosViewModel.CurrentAcademicYearNo
+        ThisYear = New AcademicYearModel With {.AcademicYear = Guid.NewGuid, .AcademicYearDsc = $"{YearNo}/{YearNo + 1}", .AcademicYearNo = YearNo,
+            .DefaultFirstSession = New Date(YearNo, 9, 8), .DefaultSessions = 30, .OpenSchedule = True}
+        Using Proxy As New AcademicYearProxy
+            Dim Saved = Await Proxy.UpdateAcademicYearModelAsync(ThisYear)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Using Proxy As New AcademicYearTermProxy
+            Dim Saved = Await Proxy.UpdateAcademicYearTermModelListAsync(New List(Of AcademicYearTermModel) From {
+                New AcademicYearTermModel With {.AcademicYearTerm = Guid.NewGuid, .AcademicYear = ThisYear.AcademicYear, .AcademicYearTermDsc = "Autumn", .TermNo = 1,
+                    .FromDate = New Date(YearNo, 9, 1), .ToDate = New Date(YearNo, 12, 19), .DefaultFirstSession = New Date(YearNo, 9, 8), .DefaultSessions = 12},
+                New AcademicYearTermModel With {.AcademicYearTerm = Guid.NewGuid, .AcademicYear = ThisYear.AcademicYear, .AcademicYearTermDsc = "Spring", .TermNo = 2,
+                    .FromDate = New Date(YearNo + 1, 1, 5), .ToDate = New Date(YearNo + 1, 3, 27), .DefaultFirstSession = New Date(YearNo + 1, 1, 5), .DefaultSessions = 10}})
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Dim Ledger As New LedgerCodeModel With {.LedgerCodeDsc = "Tuition income", .LedgerCodeRef = "4000"}
+        LedgerCodeID = Ledger.LedgerCode
+        Using Proxy As New LedgerCodeProxy
+            Dim Saved = Await Proxy.UpdateLedgerCodeModelAsync(Ledger)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Using Proxy As New ServiceTypeProxy
+            ServiceTypeID = Guid.NewGuid
+            Dim Saved = Await Proxy.UpdateServiceTypeModelAsync(New ServiceTypeModel With {.ServiceType = ServiceTypeID, .ServiceTypeDsc = "School tuition",
+                .ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.SchoolDirectTuition, .LedgerCode = Ledger.LedgerCode})
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Dim Kind As New TeacherActivityTypeModel With {.TeacherActivityTypeDsc = "Tuition"}
+        Using Proxy As New TeacherActivityTypeProxy
+            Dim Saved = Await Proxy.UpdateTeacherActivityTypeModelAsync(Kind)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Dim Group As New ActivityGroupModel With {.ActivityGroup = Guid.NewGuid, .ActivityGroupDsc = "Strings", .TeacherActivityType = Kind.TeacherActivityType}
+        Using Proxy As New ActivityGroupProxy
+            Dim Saved = Await Proxy.UpdateActivityGroupModelAsync(Group)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Using Proxy As New ActivityProxy
+            ActivityID = Guid.NewGuid
+            Dim Saved = Await Proxy.UpdateActivityModelAsync(New ActivityModel With {.Activity = ActivityID, .ActivityDsc = "Violin", .ActivityGroup = Group.ActivityGroup})
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Return School
+    End Function
+
+    ''' <summary>
+    ''' The school's card as the console opens it (its lookup row chosen), with its record loaded and
+    ''' its schedule's lookups and plans loaded as the schedule tab loads them.
+    ''' </summary>
+    Private Async Function OpenScheduleAsync(School As ContactModel) As Task(Of ContactViewModel)
+        Dim Container As New DisplayContainerViewModel With {.LKViewModelCollection = New LKContactViewModelCollection}
+        XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel = Container
+        Dim Row As LKContactModel
+        Using Proxy As New ContactProxy
+            Dim Found = Await Proxy.ContactLookupItemAsync(School.ContactID)
+            Assert.True(Found.Success, Found.ErrorContext?.Message)
+            Row = Found.Model
+        End Using
+        Dim Entry As New MenuItem With {.ItemKey = "Contact", .ItemName = "Contact", .ItemType = MenuCommandType.RecordCard, .ItemClass = "Contact"}
+        Dim Card As New ContactViewModel
+        Card.SetDisplayContainerViewModel(Container)
+        Card.DefineInitialMenu(Entry)
+        Container.SetMainPanel(New TestView, Card, Entry.ItemKey)
+        Card.SetRootViewModel(Card)
+        Card.RecordCardViewModelCreate(New LKContactViewModel With {.LKContactModel = Row}, Entry)
+        Dim Opened = Await Card.GetItemAsync(School.ContactID)
+        Assert.True(Opened.Success, Opened.ErrorContext?.Message)
+        Dim Loaded = Await Card.ActivityPlanViewModelCollection.InitialiseDataloadAsync()
+        Assert.True(Loaded.Success, Loaded.ErrorContext?.Message)
+        Return Card
+    End Function
+
+    <Fact>
+    Public Async Function AddedActivityPlanIsStoredWithItsYearOnCommit() As Task
+        Await PickDatabaseAsync()
+        Dim School = Await SeedSchoolAsync()
+        Await SyncOnceAsync()
+        CreateLocalTables()
+        Dim Card = Await OpenScheduleAsync(School)
+        Dim Schedule = Card.ActivityPlanViewModelCollection
+        Assert.Equal(XperiosEnums.ScheduleOwnerTypeEnum.School, Schedule.ScheduleOwnerType)
+
+        Dim Added = Await Within("AddActivityPlan", Schedule.ProcessCommandAsync("AddActivityPlan"))
+        Assert.True(Added.CommandProcessed)
+        Assert.True(Platform.Messages.IsEmpty, String.Join(" | ", Platform.Messages))
+        Dim Plan = Schedule.NewActivityPlanViewModel
+        Assert.NotNull(Plan)
+        Assert.Equal(ActivityPlanViewModelCollection.ActivityPlanModeEnum.CreateMode, Schedule.ActivityPlanMode)
+        Assert.Equal(School.ContactID, Plan.VenueID)
+        Dim Year = Plan.ActivityPlanYearViewModelCollection.CurrentListViewModel
+        Assert.NotNull(Year)
+        Assert.Equal(Schedule.AcademicYear, Year.AcademicYear)
+        Assert.Equal(12, Year.Term1Sessions)
+        Assert.Equal(10, Year.Term2Sessions)
+        ' The user fills in the plan's description, service type, activity and ledger code.
+        Plan.ActivityPlanDsc = "Year 4 violin"
+        Plan.ServiceType = Schedule.AvailableServiceTypeLK.Single().ID
+        Plan.Activity = Schedule.AvailableActivityLK.Single().ID
+        Plan.LedgerCode = Schedule.AvailableLedgerCodeLK.Single().ID
+
+        Dim Committed = Await Within("CommitActivity", Schedule.ProcessCommandAsync("CommitActivity"))
+
+        Assert.True(Committed.CommandProcessed)
+        Assert.True(Platform.Messages.IsEmpty, String.Join(" | ", Platform.Messages))
+        Assert.Equal(ActivityPlanViewModelCollection.ActivityPlanModeEnum.ViewMode, Schedule.ActivityPlanMode)
+        Assert.Contains(Plan, Schedule.VmList)
+        Using Proxy As New ActivityPlanProxy
+            Dim Stored = Await Proxy.GetActivityPlanModelAsync(Plan.ActivityPlan, 0)
+            Assert.True(Stored.Success, Stored.ErrorContext?.Message)
+            Assert.Equal("Year 4 violin", Stored.Model.ActivityPlanDsc)
+            Assert.Equal(School.ContactID, Stored.Model.VenueID)
+        End Using
+        Using Proxy As New ActivityPlanYearProxy
+            Dim Stored = Await Proxy.GetActivityPlanYearModelListByActivityPlanAsync(Plan.ActivityPlan)
+            Assert.True(Stored.Success, Stored.ErrorContext?.Message)
+            Dim StoredYear = Assert.Single(Stored.ModelList)
+            Assert.Equal(Year.ActivityPlanYear, StoredYear.ActivityPlanYear)
+            Assert.Equal(Schedule.AcademicYear, StoredYear.AcademicYear)
+            Assert.Equal(12, StoredYear.Term1Sessions)
+        End Using
+    End Function
+
+    <Fact>
+    Public Async Function PupilsAddedToAPlanTakeAnEntryForEachOfItsVenueSessions() As Task
+        Await PickDatabaseAsync()
+        Dim School = Await SeedSchoolAsync()
+        ' A plan of the school for this year, diarised: its two sessions at the school.
+        Dim Plan As New ActivityPlanModel With {.ActivityPlanDsc = "Year 4 violin", .ServiceType = ServiceTypeID, .VenueID = School.ContactID,
+            .Activity = ActivityID, .LedgerCode = LedgerCodeID, .StartDate = ThisYear.DefaultFirstSession}
+        Dim PlanYear As New ActivityPlanYearModel With {.ActivityPlan = Plan.ActivityPlan, .AcademicYear = ThisYear.AcademicYear, .Frequency = "W",
+            .Term1Sessions = 2, .Term1StartDate = Date.Today}
+        Dim Sessions = {1, 2}.Select(Function(No) New DiaryModel With {.Owner = School.ContactID, .ContactCategory = XperiosEnums.ContactCategoryEnum.School,
+            .Subject = Plan.ActivityPlanDsc, .Location = School.ContactName, .ActivityPlanYear = PlanYear.ActivityPlanYear, .AcademicYear = ThisYear.AcademicYear,
+            .SessionNo = No, .DiaryEntryType = "S", .Duration = 30, .StartDateTime = Date.Today.AddDays(7 * No).AddHours(9)}).ToList()
+        Using Proxy As New ActivityPlanProxy
+            Assert.True((Await Proxy.UpdateActivityPlanModelAsync(Plan)).Success)
+        End Using
+        Using Proxy As New ActivityPlanYearProxy
+            Assert.True((Await Proxy.UpdateActivityPlanYearModelAsync(PlanYear)).Success)
+        End Using
+        Using Proxy As New DiaryProxy
+            Assert.True((Await Proxy.UpdateDiaryModelListAsync(Sessions)).Success)
+        End Using
+        Await SyncOnceAsync()
+        CreateLocalTables()
+        Dim Card = Await OpenScheduleAsync(School)
+        Dim Schedule = Card.ActivityPlanViewModelCollection
+        Dim Shown = Schedule.VmList.Single(Function(x) x.ActivityPlan = Plan.ActivityPlan)
+        Await Schedule.SetCurrentListItemAsync(Shown)
+        ' The plan's year of the schedule's academic year is listed; the user picks it.
+        Dim Current = Assert.Single(Shown.ActivityPlanYearViewModelCollection.VmList)
+        Assert.Equal(PlanYear.ActivityPlanYear, Current.ActivityPlanYear)
+        Await Shown.ActivityPlanYearViewModelCollection.SetCurrentListItemAsync(Current)
+        Assert.True((Await Current.LoadDiaryAsync()).Success)
+
+        ' The plan's Add Pupil dialog, as ActivityPlanViewModel.AddPupilAsync sets it up, with two
+        ' pupils added through its own command; its save adds them to the plan.
+        Dim Dialog As New AddPupilManagerViewModel(Card, "Add Pupil")
+        Dialog.InitialiseViewModel()
+        Await Dialog.InitialiseDataloadAsync()
+        Dialog.ActivityPlanDsc = Shown.ActivityPlanDsc
+        Dialog.ActivityPlanYearViewModel = Current
+        For Each Name In {"Ava Stone", "Ben Cole"}
+            Assert.True((Await Dialog.ProcessCommandAsync("AddPupil")).CommandProcessed)
+            Dim Pupil = Dialog.AddPupilList.Last()
+            Pupil.FirstName = Name.Split(" "c)(0)
+            Pupil.LastName = Name.Split(" "c)(1)
+            Pupil.LessonType = "G"
+        Next
+        Dialog.SavePupils()
+
+        Assert.True(Platform.Messages.IsEmpty, String.Join(" | ", Platform.Messages))
+        Assert.True(Card.Modified)
+        Dim Applicants = Shown.PupilActivityViewModelCollection.VmList.OfType(Of TuitionApplicantViewModel).ToList()
+        Assert.Equal({"Ava", "Ben"}, Applicants.Select(Function(x) x.FirstName).OrderBy(Function(x) x).ToArray())
+        For Each Applicant In Applicants
+            ' Each pupil has an entry of their own for each session, at its time, with the lookup
+            ' row that names them and links their tuition place.
+            Dim Own = Card.DiaryViewModelCollection.VmList.Where(Function(x) x.Owner = Applicant.TuitionApplicant).OrderBy(Function(x) x.SessionNo).ToList()
+            Assert.Equal({1, 2}, Own.Select(Function(x) x.SessionNo).ToArray())
+            Assert.Equal(Sessions.Select(Function(x) x.StartDateTime).ToArray(), Own.Select(Function(x) x.StartDateTime).ToArray())
+            Assert.All(Own, Sub(x)
+                                Assert.Equal(CInt(XperiosEnums.ContactCategoryEnum.Pupil), CInt(x.ContactCategory))
+                                Assert.Equal(PlanYear.ActivityPlanYear, x.ActivityPlanYear)
+                                Assert.True(x.ItemModel.IsAdded)
+                                Assert.Equal(Applicant.FirstName, x.LKDiaryViewModel.LKDiaryModel.FirstName)
+                                Assert.Equal(Applicant.TuitionApplicant, x.LKDiaryViewModel.LKDiaryModel.TuitionApplicant)
+                            End Sub)
+        Next
+    End Function
+
+    ''' <summary>
+    ''' The platform's UI calls (030's PlatformHelper in the program): the messages shown are kept,
+    ''' questions are answered Yes; any other call throws NotSupportedException.
+    ''' </summary>
+    Private Class TestPlatform
+        Inherits RealProxy
+
+        Public ReadOnly Messages As New Concurrent.ConcurrentQueue(Of String)
+
+        Public Sub New()
+            MyBase.New(GetType(IPlatformHelper))
+        End Sub
+
+        Public Overrides Function Invoke(Message As IMessage) As IMessage
+            Dim Method = CType(Message, IMethodCallMessage)
+            Dim Result As Object = Nothing
+            Select Case Method.MethodName
+                Case NameOf(IPlatformHelper.DisplayErrorMessage)
+                    Messages.Enqueue(Method.Args(0) & ": " & If(TryCast(Method.Args(1), IErrorContext)?.Message, If(TryCast(Method.Args(1), Exception)?.Message, Method.Args(1))))
+                Case NameOf(IPlatformHelper.DisplayMessage)
+                    Messages.Enqueue(Method.Args(0) & ": " & CStr(Method.Args(1)))
+                Case NameOf(IPlatformHelper.Question)
+                    Result = If(Method.ArgCount = 2, CObj(True), CObj(1))
+                Case Else
+                    Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
+            End Select
+            Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' The card's view (030's in the program), which only takes its data context.
+    ''' </summary>
+    Private Class TestView
+        Implements IDisplayPanelChild
+
+        Public Sub SetDataContext(ViewModel As Object) Implements IDisplayPanelChild.SetDataContext
+        End Sub
+    End Class
+
+End Class
