@@ -418,50 +418,36 @@ Partial Public Class TuitionApplicantViewModel
 
 
     Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-        ' Uses this view model's own ID.
-        Return Await GetItemAsync(Me.ID, IncludeDependantsMask)
+
+        ' Any mask passed in is replaced, so every fetch uses ItemIncludeDefault.
+        IncludeDependantsMask = ItemIncludeDefault
+
+        Dim response As ServerReplyContext = Await ItemHandlerObj.GetItemAsync(ItemTypes.ItemType_TuitionApplicants, Me, IncludeDependantsMask)
+
+        Return response
+
     End Function
 
     Public Overrides Async Function GetItemAsync(ByVal ID As Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-        Me.IncludeDependantsMask = IncludeDependantsMask
-        ' When no update is required, the current item is kept and a fresh context is returned.
-        If Not Await Me.UpdateRequiredAsync() Then
-            Return New ServerReplyContext()
-        End If
 
-        ' Lookups are loaded here only when there is no parent collection.
-        If Me.ParentCollection Is Nothing Then
-            Me.LookupsLoaded = Await Me.LoadLookupsAsync()
-        End If
+        IncludeDependantsMask = ItemIncludeDefault
 
-        Me.BeforeGetItem()
+        Dim response As ServerReplyContext = Await ItemHandlerObj.GetItemAsync(ItemTypes.ItemType_TuitionApplicants, Me, ID, IncludeDependantsMask)
 
-        Dim serverReply As ServerModelReplyContext(Of TuitionApplicantModel) = Await New TuitionApplicantProxy(UseMaster, False).GetTuitionApplicantModelAsync(ID)
-        If Not serverReply.Success Then Return serverReply.ToServerReplyContext
+        Return response
 
-        ' A successful reply with no model is turned into a not-found failure.
-        If serverReply.Model Is Nothing Then
-            serverReply.ResultInformation = ""
-            serverReply.Success = False
-            serverReply.ErrorContext = New ErrorContext(String.Format("TuitionApplicant with ID {0} not found", ID), "", "")
-            Return serverReply.ToServerReplyContext()
-        End If
-
-        Me.ItemModel = serverReply.Model
-
-        Await LoadLinkedTablesAsync()
-        Await AfterGetItemAsync()
-
-        ' Cleared last, so values set while loading do not count as edits.
-        Me.Modified = False
-
-        Return serverReply.ToServerReplyContext
     End Function
 
 #Region " Linked Tables "
 
     Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
-        Return Await LoadLinkedTablesAsync()
+
+        If LKViewModel Is Nothing Then
+
+            Dim LKBaseViewModel As ILKBaseViewModel = PupilActivityLK.GetLookupItem(ItemTypes.ItemType_TuitionApplicants, New Guid, LKItemId.TuitionApplicant_Flag)
+
+        End If
+
     End Function
 
     Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
@@ -479,20 +465,8 @@ Partial Public Class TuitionApplicantViewModel
 
 #Region " Data Persistence "
 
-    ''' <summary>
-    ''' Each step runs only if the one before succeeded; the first failing reply is returned, and
-    ''' Modified is cleared only after the after-update hook succeeds.
-    ''' </summary>
     Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
-        Dim Result As ServerReplyContext = Await Me.BeforeUpdateUserCodeAsync()
-        If Result.Success Then
-            Result = Await New TuitionApplicantProxy(Me.UseMaster, False).UpdateTuitionApplicantModelAsync(Me.ItemModel)
-            If Result.Success Then
-                Result = Await Me.AfterUpdateUserCodeAsync()
-                If Result.Success Then Me.Modified = False
-            End If
-        End If
-        Return Result
+        Return Await ItemHandlerObj.SaveItemAsync(ItemTypes.ItemType_TuitionApplicants, Me)
     End Function
 
 #End Region
@@ -510,6 +484,12 @@ Partial Public Class TuitionApplicantViewModel
 
     End Sub
 
+    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
+
+        Dim LKObj As LKTuitionApplicantModel = Nothing
+        LKObj = Await LookupHandlerObj.LoadTuitionApplicantListLookupAsync(LKTuitionApplicantObject.MasterListName)
+
+    End Function
 
 #End Region
 
