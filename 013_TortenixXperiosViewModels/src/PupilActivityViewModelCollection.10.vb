@@ -33,11 +33,11 @@ Partial Public Class PupilActivityViewModelCollection
         If Value.IsTuitionApplicantType Then
             Dim vm = CType(Value, TuitionApplicantViewModel)
 
-            Dim RetVal = Await vm.LoadHireViewModelAsync
+            Dim RetVal = Await vm.LoadAssociatedLookupHireAsync
             Dim RetVal2 = Await vm.LoadTuitionApplicantRemissionEvidenceAsync
 
             If vm.IsInActivity Then
-                Dim ret = Await vm.EnsurePupilDiaryIsLoaded
+                Dim ret = Await vm.LoadTuitionDiaryInfoAsync
 
             End If
 

@@ -151,6 +151,27 @@ Public Partial Class TuitionApplicantViewModel
         Return remissionEvidenceReplyContext
     End Function
 
+    Public Async Function LoadPupilDiaryAsync() As Task(Of ServerReplyContext)
+
+        ' The loaded flag is set only on success, so a failed read is retried on the next call.
+        ' Nothing is read while the parent has no diary collection.
+        If Not Me.IsPupilDiaryLoaded AndAlso Me.ParentCollection.DiaryViewModelCollection IsNot Nothing Then
+
+            ' Then all entries for this tutition applicant
+            Dim diaryReplyContext = Await Me.ParentCollection.DiaryViewModelCollection.GetDiaryByPupilActivityIDLookupAsync(Me.TuitionApplicant, Nothing)
+
+            If diaryReplyContext.Success Then
+                Me.IsPupilDiaryLoaded = True
+                RaisePropertyChanged(NameOf(PupilDiaryViewModels))
+            Else
+                DisplayErrorMessage("Read Diary", diaryReplyContext.ErrorContext, True, Nothing)
+            End If
+            Return diaryReplyContext
+        End If
+
+        Return New ServerReplyContext()
+    End Function
+
 
 
 #End Region

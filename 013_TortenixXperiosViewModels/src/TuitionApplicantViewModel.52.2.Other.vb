@@ -39,39 +39,6 @@ Partial Public Class TuitionApplicantViewModel
     End Function
 
 
-    Public Async Function ReschedulePupilDiaryAsync() As Task(Of ServerReplyContext)
-
-        Dim httpRestClientParameters = New HttpRestClientParameters("SaveTuitionApplicantService")
-
-        'passing the request to the remote server, avoid the client side timeout of 100 seconds
-        'populate the request
-        'request the rescheduling of the events after the start date has chnaged - send the request async, don't wait for the reply
-        Dim PupilDiaryReschedulingRequest As New TuitionApplicantSaveRequest(TuitionApplicantModel) With
-               {
-               .AsyncDB = False,
-               .SetModified = False,
-               .DiaryReschedulePupilDiary_Request = New DiaryReschedulePupilDiaryRequest With {
-               .PupilActivity_ApplicationID = TuitionApplicantModel.ApplicationID,
-                .PupilActivity_Start = TuitionApplicantModel.StartDate,
-                .RestoringWithdrawal = False,
-                .RescheduleAfterChangeStart = True
-                   }
-               }
-
-        'run the update without waiting for the reply as this get handled asynchronously
-        Dim ServerPupilDiaryRescheduleASyncReply As ServerSyncReplyModel = Nothing
-        ' TryPostCallToWCF runs on a dedicated long-running thread, so the blocking post does not
-        ' hold the caller's thread. The method still awaits its completion.
-        Await Task.Factory.StartNew(
-            Sub()
-                ServerPupilDiaryRescheduleASyncReply = httpRestClientParameters.TryPostCallToWCF(PupilDiaryReschedulingRequest)
-            End Sub, TaskCreationOptions.LongRunning)
-
-        ' Callers always get Nothing. The reply captured above is not inspected.
-        Return Nothing
-
-    End Function
-
     Public Async Function RescheduleUpdatedPupilStartDate1to1DiaryAsync() As Task(Of ServerReplyContext)
         ' With at most one pupil, the 1-to-1 handling is skipped and the plain diary reschedule is
         ' used instead.
@@ -174,89 +141,6 @@ Partial Public Class TuitionApplicantViewModel
         Return Await ReschedulePupilDiaryAsync()
     End Function
 
-
-    Public Async Function DefineEditStartDateAsync() As Task(Of ServerReplyContext)
-
-        Dim httpRestClientParameters = New HttpRestClientParameters("SaveTuitionApplicantService")
-
-        'passing the request to the remote server, avoid the client side timeout of 100 seconds
-        'populate the request
-        'request the rescheduling of the events after the start date has chnaged - send the request async, don't wait for the reply
-        Dim PupilDiaryEditRequest As New TuitionApplicantSaveRequest(TuitionApplicantModel) With
-               {
-               .AsyncDB = False,
-               .SetModified = False,
-               .DiaryDefineEditStartDate_Request = New DiaryDefineEditStartDateRequest() With {
-               .PupilActivity_ApplicationID = TuitionApplicantModel.OriginalApplicationFK,
-                .PupilActivity_Start = TuitionApplicantModel.StartDate
-                   }
-               }
-
-        'run the update without waiting for the reply as this get handled asynchronously
-        Dim ServerPupilDiaryEditASyncReply As ServerSyncReplyModel = Nothing
-        Await Task.Factory.StartNew(
-            Sub()
-                ServerPupilDiaryEditASyncReply = httpRestClientParameters.TryPostCallToWCF(PupilDiaryEditRequest)
-            End Sub, TaskCreationOptions.LongRunning)
-
-        'update the diary
-        Return Await ReschedulePupilDiaryAsync()
-
-    End Function
-
-
-    Public Async Function LoadAssociatedLookupHireAsync() As Task(Of ServerReplyContext)
-        'load the pupil's diary
-        Dim LoadResponse = Await LKTuitionApplicantViewModel.LoadLKTuitionApplicantAsync(New LoadLKViewModelRequest(Of LKTuitionApplicantModel) With
-                                                          {
-                                                           .ID = LKTuitionApplicantViewModel.ID
-                                                          })
-        ' A failed load returns before any properties are copied onto TuitionApplicantModel.
-        If LoadResponse.ServerResponse.ServerReplyMessage <> ServerReplyMessage.Class_ActionSuccessful Then Return LoadResponse.ServerResponse
-
-        'update the tuition applicant record in the view model with the lktuitionapplicantmodel record
-        If Not ApplyPropertyUpdatesFromModel(LKTuitionApplicantViewModel.LKTuitionApplicantModel, TuitionApplicantModel) Then
-            Return CreateClassCommandFailedServerResponse()
-        End If
-        Return CreateClassCommandUpdateSuccessfulServerResponse()
-    End Function
-    Public Async Function LoadTuitionDiaryInfoAsync() As Task(Of ServerReplyContext)
-        'load the pupil's diary
-        Dim LoadResponse = Await LoadPupilDiaryAsync()
-        ' Diary lookups load only after the pupil's diary has loaded successfully.
-        If LoadResponse.ServerReplyMessage <> ServerReplyMessage.Class_ActionSuccessful Then Return LoadResponse
-
-        'load the lookups
-        Return Await LoadDiaryAsync(ActivityPlanYear)
-    End Function
-
-    Public Async Function LoadPupilDiaryAsync() As Task(Of ServerReplyContext)
-        ' Search and read-only views return Nothing without contacting the server.
-        If IsSearchMode Then Return Nothing
-        If IsReadOnly Then Return Nothing
-        'load the pupil's diary
-
-        Dim httpRestClientParameters = New HttpRestClientParameters("RetrieveTuitionApplicantDiary")
-
-        'using the request to the remote server, increase the client side timeout of 100 seconds - set the clientside timeout to 5 minutes to fetch the diary from a server that may be in the freezer.
-        'retrieve the tuitionapplicant from the server, avoid the client side timeout of 100 seconds
-
-        'populate the request
-        Dim RetrieveTuitionApplicantDiary As New TuitionApplicantDiaryLoadRequest(SchemaCentreDBName, ApplicationID)
-        Await TuitionApplicantModel.CreateDiaryAsync(httpRestClientParameters.TryPostCallToWCF(RetrieveTuitionApplicantDiary).PupilDiaryModelList)
-
-        ' The work days are copied only when the loaded list is non-empty. An empty load keeps the
-        ' existing Diary_ActivityPlanN_WorkDays_List.
-        If TuitionApplicantModel.Diary_WorkDaysList.Count > 0 Then
-            TuitionApplicantModel.Diary_ActivityPlanN_WorkDays_List.Clear()
-            For Each WorkDay In TuitionApplicantModel.Diary_WorkDaysList
-                TuitionApplicantModel.Diary_ActivityPlanN_WorkDays_List.Add(WorkDay)
-            Next
-        End If
-
-
-        Return New ServerReplyContext(ServerReplyMessage.Class_ActionSuccessful)
-    End Function
 
     Public Async Function LoadDiaryAsync(ActivityPlanYear As Guid) As Task(Of ServerReplyContext)
         'loads the events for the diary

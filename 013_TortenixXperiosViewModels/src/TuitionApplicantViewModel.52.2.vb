@@ -143,23 +143,94 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' Without a new start date this readies the edit (the allowed start window and the pupil's
-    ''' diary). With one, the start date is set and the pupil is re-diarised from it, then the
-    ''' diary is read again.
-    ''' </summary>
-    Public Async Function DefineEditStartDateAsync(Optional NewStartDate As Date? = Nothing) As Task(Of ServerReplyContext)
-        If Not NewStartDate.HasValue Then Return Await CalculateStartFinishDateFromTermAsync()
+    Public Async Function ReschedulePupilDiaryAsync() As Task(Of ServerReplyContext)
 
-        StartDate = NewStartDate
-        If Not IsInActivity OrElse Not AcademicYear.HasValue Then Return New ServerReplyContext
+        Dim httpRestClientParameters = New HttpRestClientParameters("SaveTuitionApplicantService")
 
-        Dim reply As ServerReplyContext = Await New DataProxy.TuitionApplicantProxy(Me.UseMaster, False).RediarisePupilAsync(TuitionApplicant, AcademicYear.Value, NewStartDate.Value)
-        If Not reply.Success Then Return reply
+        'passing the request to the remote server, avoid the client side timeout of 100 seconds
+        'populate the request
+        'request the rescheduling of the events after the start date has chnaged - send the request async, don't wait for the reply
+        Dim PupilDiaryReschedulingRequest As New TuitionApplicantSaveRequest(TuitionApplicantModel) With
+               {
+               .AsyncDB = False,
+               .SetModified = False,
+               .DiaryReschedulePupilDiary_Request = New DiaryReschedulePupilDiaryRequest With {
+               .PupilActivity_ApplicationID = TuitionApplicantModel.ApplicationID,
+                .PupilActivity_Start = TuitionApplicantModel.StartDate,
+                .RestoringWithdrawal = False,
+                .RescheduleAfterChangeStart = True
+                   }
+               }
 
-        IsPupilDiaryLoaded = False
-        Return Await EnsurePupilDiaryIsLoaded()
+        'run the update without waiting for the reply as this get handled asynchronously
+        Dim ServerPupilDiaryRescheduleASyncReply As ServerSyncReplyModel = Nothing
+        ' TryPostCallToWCF runs on a dedicated long-running thread, so the blocking post does not
+        ' hold the caller's thread. The method still awaits its completion.
+        Await Task.Factory.StartNew(
+            Sub()
+                ServerPupilDiaryRescheduleASyncReply = httpRestClientParameters.TryPostCallToWCF(PupilDiaryReschedulingRequest)
+            End Sub, TaskCreationOptions.LongRunning)
+
+        Return ServerPupilDiaryRescheduleASyncReply
+
     End Function
 
+    Public Async Function DefineEditStartDateAsync(Optional NewStartDate As Date? = Nothing) As Task(Of ServerReplyContext)
+
+        ' A start date given (the start date change of several applications) becomes this one's.
+        If NewStartDate.HasValue Then StartDate = NewStartDate
+
+        Dim httpRestClientParameters = New HttpRestClientParameters("SaveTuitionApplicantService")
+
+        'passing the request to the remote server, avoid the client side timeout of 100 seconds
+        'populate the request
+        'request the rescheduling of the events after the start date has chnaged - send the request async, don't wait for the reply
+        Dim PupilDiaryEditRequest As New TuitionApplicantSaveRequest(TuitionApplicantModel) With
+               {
+               .AsyncDB = False,
+               .SetModified = False,
+               .DiaryDefineEditStartDate_Request = New DiaryDefineEditStartDateRequest() With {
+               .PupilActivity_ApplicationID = TuitionApplicantModel.OriginalApplicationFK,
+                .PupilActivity_Start = TuitionApplicantModel.StartDate
+                   }
+               }
+
+        'run the update without waiting for the reply as this get handled asynchronously
+        Dim ServerPupilDiaryEditASyncReply As ServerSyncReplyModel = Nothing
+        Await Task.Factory.StartNew(
+            Sub()
+                ServerPupilDiaryEditASyncReply = httpRestClientParameters.TryPostCallToWCF(PupilDiaryEditRequest)
+            End Sub, TaskCreationOptions.LongRunning)
+
+        'update the diary
+        Return Await ReschedulePupilDiaryAsync()
+
+    End Function
+
+
+    Public Async Function LoadAssociatedLookupHireAsync() As Task(Of ServerReplyContext)
+        'load the pupil's diary
+        Dim LoadResponse = Await LKTuitionApplicantViewModel.LoadLKTuitionApplicantAsync(New LoadLKViewModelRequest(Of LKTuitionApplicantModel) With
+                                                          {
+                                                           .ID = LKTuitionApplicantViewModel.ID
+                                                          })
+        ' A failed load returns before any properties are copied onto TuitionApplicantModel.
+        If LoadResponse.ServerResponse.ServerReplyMessage <> ServerReplyMessage.Class_ActionSuccessful Then Return LoadResponse.ServerResponse
+
+        'update the tuition applicant record in the view model with the lktuitionapplicantmodel record
+        If Not ApplyPropertyUpdatesFromModel(LKTuitionApplicantViewModel.LKTuitionApplicantModel, TuitionApplicantModel) Then
+            Return CreateClassCommandFailedServerResponse()
+        End If
+        Return CreateClassCommandUpdateSuccessfulServerResponse()
+    End Function
+    Public Async Function LoadTuitionDiaryInfoAsync() As Task(Of ServerReplyContext)
+        'load the pupil's diary
+        Dim LoadResponse = Await LoadPupilDiaryAsync()
+        ' Diary lookups load only after the pupil's diary has loaded successfully.
+        If LoadResponse.ServerReplyMessage <> ServerReplyMessage.Class_ActionSuccessful Then Return LoadResponse
+
+        'load the lookups
+        Return Await EnsureTeacherDiaryIsLoaded(ActivityPlanYear)
+    End Function
 
 End Class

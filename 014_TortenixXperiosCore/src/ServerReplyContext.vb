@@ -35,6 +35,15 @@ Public Class ServerReplyContext
     End Sub
 
     ''' <summary>
+    ''' The reply's outcome as a message: Class_ActionSuccessful when it succeeded.
+    ''' </summary>
+    Public ReadOnly Property ServerReplyMessage As ServerReplyMessage
+        Get
+            Return If(Success, ServerReplyMessage.Class_ActionSuccessful, ServerReplyMessage.Class_ActionFailed)
+        End Get
+    End Property
+
+    ''' <summary>
     ''' A new reply that reports success.
     ''' </summary>
     Public Shared ReadOnly Property Successful As ServerReplyContext

@@ -614,4 +614,22 @@ Public Class TuitionApplicantModel
 
     End Function
 
+    ''' <summary>
+    ''' The application as the diary services name it (PupilActivity_ApplicationID): its TuitionApplicant key.
+    ''' </summary>
+    Public ReadOnly Property ApplicationID As Guid
+        Get
+            Return TuitionApplicant
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The application this one was first made as: the one it was transferred from, else itself.
+    ''' </summary>
+    Public ReadOnly Property OriginalApplicationFK As Guid?
+        Get
+            Return If(TransferedFrom, TuitionApplicant)
+        End Get
+    End Property
+
 End Class

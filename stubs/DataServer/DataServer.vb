@@ -153,6 +153,7 @@ Partial Public Class DataServer
                         Return LookupList(Db, "ContactActivityAttachment", "AttachmentName", Body)
                     Case "zendevioad/getuserbyid", "zendevioad/createuser"
                         Return ServeDirectory(Db, Action, Query, Body)
+                    Case "service/savetuitionapplicantservice" : Return SaveTuitionApplicantService(Db, Body)
                 End Select
 
                 For RouteNo = 0 To Routes.Length - 1
