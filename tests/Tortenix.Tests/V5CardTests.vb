@@ -1,9 +1,6 @@
 Imports System.IO
-Imports System.Net
-Imports System.Net.Http
 Imports System.Runtime.Remoting.Messaging
 Imports System.Runtime.Remoting.Proxies
-Imports System.Threading
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.DataProxy
 Imports Tortenix.Models
@@ -12,9 +9,8 @@ Imports Xunit
 
 ' V5's record cards (049) on a department: the card's lookup row comes from V5's local cache (045
 ' LocalDatabase, the rows its sync brings from the data server), and a changed card that the
-' console moves away from asks whether to save, and on Yes sends the record to V5's data service.
-' V5's proxies call the service's own address through one shared client; here that client hands
-' the calls to a local stand-in of the service.
+' console moves away from asks whether to save, and on Yes sends the record to V5's data service
+' (here the data server's stand-in, StandInServer).
 <Collection("LocalDatabase")>
 Public Class V5CardTests
     Implements IDisposable
@@ -38,6 +34,8 @@ Public Class V5CardTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         LocalDatabase.CloseLocalDatabase()
+        TortenixBaseProxy.DataServerAddress = ""
+        ProxyHelper.CustomerAPIKey = ""
         TortenixBaseProxy.SetWebAccessDefaults(False)
         Tortenix.Core.BaseProxy.WorkOffline = WasOffline
         Tortenix.Core.BaseProxy.InternetConnection = HadInternet
@@ -77,64 +75,44 @@ Public Class V5CardTests
     Public Async Function ChangedCardSavesToTheDataServiceWhenTheUserAnswersYes() As Task
         Dim Platform As New TestPlatform
         Bootstrapper.PlatformHelper = CType(Platform.GetTransparentProxy(), IPlatformHelper)
-        Dim Service As New DataServiceStandIn
-        V5Client.HandTo(Service)
-        Tortenix.Core.BaseProxy.WorkOffline = False
         Tortenix.Core.BaseProxy.InternetConnection = True
-        Dim Model As New DepartmentModel With {.Department = Guid.NewGuid, .DepartmentDsc = "Strings"}
-        Model.AcceptAllChanges()
-        Await CacheAsync(New syncDepartmentModel With {.Department = Model.Department, .DepartmentDsc = "Strings"})
-        ' The console as winSplash makes it, with the card in its display container as
-        ' DisplayRecordCardView puts it there.
-        EnsembleViewModel.DatabaseManagerViewModel = New DatabaseManagerViewModel
-        EnsembleViewModel.ConsoleViewModel = New ConsoleViewModel
-        Dim Container As New CollectionDisplayContainerViewModel With {.DisplayPanelCollectionViewModel = New DisplayPanelCollectionViewModel}
-        EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel = Container
-        Dim Card As New DepartmentViewModel With {.ItemModel = Model}
-        Card.Modified = False
-        Container.DisplayPanelCollectionViewModel.AddPanel(New CardView, Card)
-        Card.DepartmentDsc = "Strings and Harp"
+        ' The data server's stand-in, V5's proxies pointed at it as its settings point them, and a
+        ' customer's database there (its key in the master database) holding the department.
+        Using Server As New StandInServer(Path.Combine(Folder, "server"))
+            TortenixBaseProxy.SetWebAccessDefaults(False)
+            TortenixBaseProxy.DataServerAddress = Server.Address
+            Dim Customer As New CustomerModel With {.CustomerID = Guid.NewGuid, .CustomerNo = 300301, .APIKey0 = Guid.NewGuid}
+            Assert.True((Await New CustomerProxy().UpdateCustomerAsync(Customer, True)).Success)
+            ProxyHelper.CustomerAPIKey = Customer.APIKey0.ToString.ToUpper
+            Dim Model As New DepartmentModel With {.Department = Guid.NewGuid, .DepartmentDsc = "Strings"}
+            Assert.True((Await New DepartmentProxy().UpdateDepartmentAsync(Model)).Success)
+            Await CacheAsync(New syncDepartmentModel With {.Department = Model.Department, .DepartmentDsc = "Strings"})
+            ' The console as winSplash makes it, with the card in its display container as
+            ' DisplayRecordCardView puts it there.
+            EnsembleViewModel.DatabaseManagerViewModel = New DatabaseManagerViewModel
+            EnsembleViewModel.ConsoleViewModel = New ConsoleViewModel
+            Dim Container As New CollectionDisplayContainerViewModel With {.DisplayPanelCollectionViewModel = New DisplayPanelCollectionViewModel}
+            EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel = Container
+            Dim Card As New DepartmentViewModel With {.ItemModel = Model}
+            Card.Modified = False
+            Container.DisplayPanelCollectionViewModel.AddPanel(New CardView, Card)
+            Card.DepartmentDsc = "Strings and Harp"
 
-        ' The console moves on (another menu entry): a changed card asks first.
-        Assert.True(Container.UpdateRequired())
+            ' The console moves on (another menu entry): a changed card asks first.
+            Assert.True(Container.UpdateRequired())
 
-        Assert.Equal("Would you like to save changes?", Assert.Single(Platform.Questions))
-        Dim Deadline = Date.Now.AddSeconds(30)
-        Dim Saved As (Path As String, Body As String) = Nothing
-        Do Until Service.Saves.TryPeek(Saved)
-            Assert.True(Date.Now < Deadline, "No save reached the data service")
-            Await Task.Delay(50)
-        Loop
-        Assert.EndsWith("/api/Department/UpdateDepartmentAsync", Saved.Path)
-        Assert.Contains("""DepartmentDsc"":""Strings and Harp""", Saved.Body)
-        Assert.Contains(Model.Department.ToString, Saved.Body)
+            Assert.Equal("Would you like to save changes?", Assert.Single(Platform.Questions))
+            ' The card's save ends by accepting its model's changes.
+            Dim Deadline = Date.Now.AddSeconds(30)
+            Do While Model.IsAddedOrModifiedOrDeleted
+                Assert.True(Date.Now < Deadline, "The card's save did not finish")
+                Await Task.Delay(50)
+            Loop
+            Dim Read = Await New DepartmentProxy().GetDepartmentAsync(Model.Department)
+            Assert.True(Read.Success, Read.ErrorContext?.Message)
+            Assert.Equal("Strings and Harp", Read.Model.DepartmentDsc)
+        End Using
     End Function
-
-    ''' <summary>
-    ''' Stands in for V5's data service: records each call that carries a record and answers every
-    ''' call as the service does when it succeeds.
-    ''' </summary>
-    Private NotInheritable Class DataServiceStandIn
-        Inherits HttpMessageHandler
-
-        Public ReadOnly Saves As New Concurrent.ConcurrentQueue(Of (Path As String, Body As String))
-
-        Protected Overrides Async Function SendAsync(Request As HttpRequestMessage, Token As CancellationToken) As Task(Of HttpResponseMessage)
-            If Request.Content IsNot Nothing Then Saves.Enqueue((Request.RequestUri.AbsolutePath, Await Request.Content.ReadAsStringAsync()))
-            Return New HttpResponseMessage(HttpStatusCode.OK) With {.Content = New StringContent("{""Success"":true}")}
-        End Function
-    End Class
-
-    ''' <summary>
-    ''' V5's proxies share one web client (TortenixBaseProxy's); this hands its calls to the stand-in.
-    ''' </summary>
-    Private NotInheritable Class V5Client
-        Inherits TortenixBaseProxy
-
-        Public Shared Sub HandTo(Service As HttpMessageHandler)
-            TortenixHttpClient = New HttpClient(Service)
-        End Sub
-    End Class
 
     ''' <summary>
     ''' The record card's view in the console's display panel.
