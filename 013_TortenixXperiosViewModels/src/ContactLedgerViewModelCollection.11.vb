@@ -18,83 +18,16 @@ Partial Public Class ContactLedgerViewModelCollection
 
 #End Region
 
-    Private Async Function PrepareHireRecalculateAsync(DLInvoiceViewModel As DLInvoiceViewModel, DLInvoiceLineViewModel As DLInvoiceLineViewModel) As Task(Of ServerReplyContext)
-        'Call update on parent global ledger DL line - flag as processed
-        Me.ParentLedgerViewModel.ContactLedgerModel.UpdateDeliveryInvoiceLine(DLInvoiceLineViewModel, smgGlobal)
-
-        'Get current activity, post HH charges
-        Dim PupilActivityList As ServerObjectReplyContext(Of IPupilActivityViewModel) = Await RootViewModel.PupilEventsViewModelCollection.CurrentCollection.GetActivitiesAsync(DLInvoiceViewModel.PupilEventsViewModel.PupilEventID)
-        Dim PupilActivityViewModel As IPupilActivityViewModel = Nothing
-
-        If PupilActivityList.NoError Then
-            ' The first PostHireCharge activity is used. If the list call fails or none is found,
-            ' PupilActivityViewModel stays Nothing and no repost happens.
-            For Each PAViewModel As PupilActivityViewModel In PupilActivityList.ViewModelList
-                If PAViewModel.ActivityActionTypeEnum = ActivityActionTypeEnum.PostHireCharge Then
-                    PupilActivityViewModel = PAViewModel
-                    Exit For 'pupil event can normally only have one hire post
-                End If
-            Next
-        End If
-
-        'Repost post progress payment to re-calculate VAT components
-        Dim RecalculatePost As Boolean
-        RecalculatePost = Await DLInvoiceViewModel.ShouldRecalculateHireProgress(PupilActivityViewModel, DLInvoiceLineViewModel)
-
-        If RecalculatePost AndAlso Not PupilActivityViewModel Is Nothing Then
-            ' HireCompleted picks the allocation mode, and the restore post below uses the same
-            ' rule.
-            Dim reversePL As AllocationMode = If(PupilActivityViewModel.HireCompleted, AllocationMode.smaHireCompleted, AllocationMode.smaExactValue)
-            ' The reversal is the negated net charge, so 120.00 posts as -120.00. A zero charge
-            ' skips both posts.
-            Dim reverseValue As Decimal = -PupilActivityViewModel.ToProcessNetCharge
-            If PupilActivityViewModel.PostHireCharge AndAlso reverseValue <> 0 AndAlso reversePL <> AllocationMode.smaNotSet Then
-                Dim postDescription As String = "REV " & PupilActivityViewModel.ActivityDate.ToString("dd-MM-yyyy")
-                Dim retID As Integer
-                Dim postResult = Me.ParentLedgerViewModel.ContactLedgerModel.PostActivity(PupilActivityViewModel, postDescription, reversePL, reverseValue, retID)
-
-                If postResult.ErrorMessage = "" Then
-                    Dim restorePL As AllocationMode = If(PupilActivityViewModel.HireCompleted, AllocationMode.smaHireCompleted, AllocationMode.smaExactValue)
-
-                    ' The second post uses zero value and the reversal's retID. It runs only when
-                    ' the reversal reported no error.
-                    Dim restoreResult = Me.ParentLedgerViewModel.ContactLedgerModel.PostActivity(PupilActivityViewModel, "", restorePL, 0, retID)
-
-                    If restoreResult.ErrorMessage = "" Then
-                        PupilActivityViewModel.ReloadChildrenCollections()
-
-                        PupilActivityViewModel.PostRetainedUnrefreshedLedger = Me.ParentLedgerViewModel.ContactLedgerModel.GetRetainedUnrefreshedLedger(True)
-                        UpdatePupilActivity(PupilActivityViewModel)
-                    Else
-                        Return New ServerReplyContext(restoreResult, "Post Hire Activity", "")
-                    End If
-                Else
-                    Dim AllocationString As String = Utility.SplitResourceString(PL_ALLOCATIONS, BL_FIBREID, QPL_MANUAL, Nothing)
-                    Dim PLString As String = Utility.GetStringListItemRef(AllocationString, reversePL)
-
-                    ' This server message is matched case-insensitively and reworded with the
-                    ' amount and allocation name. Any other error returns straight away.
-                    If postResult.ErrorMessage.ToLower = "you have no unallocated value" Then
-                        postResult.SetError("Post Hire Activity", "There is insufficient unallocated value to unpost ledger charge of " & reverseValue.ToString("C") & " to " & PLString & " for this activity", "")
-                    Else
-                        Return New ServerReplyContext(postResult, "Post Hire Activity", "")
-                    End If
-                End If
-            End If
-        End If
-
-        Return New ServerReplyContext()
-    End Function
     Private Async Function PreparePostReceiptAsync() As Task(Of ServerReplyContext)
         'Search for a payment schedule...
         Dim DefaultPaymentScheduleViewModel As PaymentScheduleViewModel
         'the payment schedule does not contain DL ID, so get one and use whatever we get...
-        DefaultPaymentScheduleViewModel = Me.RootViewModel.PaymentSchedulesViewModelCollection.CurrentCollection.DefaultCollection.CurrentListViewModel
+        DefaultPaymentScheduleViewModel = Me.PaymentScheduleViewModelCollection.CurrentListViewModel
 
         ' With no default schedule the error is shown, and a plain ServerReplyContext is still
         ' returned.
         If DefaultPaymentScheduleViewModel Is Nothing Then
-            Utilities.DisplayErrorMessage("Post DL Invoice", "Payment Schedule Page Layout is not configured correctly")
+            BaseViewModel.DisplayErrorMessage("Post DL Invoice", "Payment Schedule Page Layout is not configured correctly")
             Return New ServerReplyContext
         End If
 
@@ -103,7 +36,7 @@ Partial Public Class ContactLedgerViewModelCollection
     Private Async Function PostDLReceiptAddAsync(PostTransactionViewModel As PostTransactionViewModel) As Task(Of ServerReplyContext)
         Dim defaultPaymentScheduleViewModel As PaymentScheduleViewModel
 
-        defaultPaymentScheduleViewModel = Me.RootViewModel.PaymentSchedulesViewModelCollection.CurrentCollection.DefaultCollection.CurrentListViewModel
+        defaultPaymentScheduleViewModel = Me.PaymentScheduleViewModelCollection.CurrentListViewModel
 
         If Not defaultPaymentScheduleViewModel Is Nothing Then
             Dim PostAccountsIntegrationModel As PostAccountsIntegrationModel
@@ -134,7 +67,7 @@ Partial Public Class ContactLedgerViewModelCollection
             result2 = Me.ParentLedgerViewModel.ContactLedgerModel.PostReceiptAddition(PostAccountsIntegrationModel.CurrencyID, PostAccountsIntegrationModel.PostingValue1, PostAccountsIntegrationModel.PostingValue2, defaultPaymentScheduleViewModel.PaymentScheduleID, defaultPaymentScheduleViewModel.DefaultScheduleLineViewModel.PaymentScheduleLineID, PostAccountsIntegrationModel.PostingDate, PostAccountsIntegrationModel.TransactionType = TransTypeEnum.ttCreditCardAuthority)
 
             If String.IsNullOrEmpty(result2.ErrorMessage) Then
-                Me.RootViewModel.PaymentSchedulesViewModelCollection.CurrentCollection.UpdateServer()
+                Me.PaymentScheduleViewModelCollection.UpdateServer()
 
                 Await UpdateDLInvoiceReceiptBatch()
 
@@ -155,14 +88,14 @@ Partial Public Class ContactLedgerViewModelCollection
         Else
             ' The same plain reply is returned here as in PreparePostReceiptAsync when the layout
             ' has no default schedule.
-            Utilities.DisplayErrorMessage("Post DL Invoice", "Payment Schedule Page Layout is not configured correctly")
+            BaseViewModel.DisplayErrorMessage("Post DL Invoice", "Payment Schedule Page Layout is not configured correctly")
             Return New ServerReplyContext
         End If
     End Function
     Private Async Function PostDelegateReturnedReceiptAsync(DLInvoiceViewModel As DLInvoiceViewModel) As Task(Of ServerReplyContext)
         Dim defaultPaymentScheduleViewModel As PaymentScheduleViewModel
 
-        defaultPaymentScheduleViewModel = Me.RootViewModel.PaymentSchedulesViewModelCollection.CurrentCollection.DefaultCollection.CurrentListViewModel
+        defaultPaymentScheduleViewModel = Me.PaymentScheduleViewModelCollection.CurrentListViewModel
 
         If Not defaultPaymentScheduleViewModel Is Nothing Then
             Dim result As PostAccountsIntegrationModel
@@ -174,14 +107,14 @@ Partial Public Class ContactLedgerViewModelCollection
             result = Me.ParentLedgerViewModel.ContactLedgerModel.PostReceiptAddition(DLInvoiceViewModel.CurrencyID, Math.Abs(DLInvoiceViewModel.DLInvoiceLineViewModel.ActualCharge), Math.Abs(DLInvoiceViewModel.DLInvoiceLineViewModel.ActualCharge), defaultPaymentScheduleViewModel.PaymentScheduleID, defaultPaymentScheduleViewModel.DefaultScheduleLineViewModel.PaymentScheduleLineID, DLInvoiceViewModel.ReturnedDate)
 
             If String.IsNullOrEmpty(result.ErrorMessage) Then
-                Me.RootViewModel.PaymentSchedulesViewModelCollection.CurrentCollection.UpdateServer()
+                Me.PaymentScheduleViewModelCollection.UpdateServer()
 
                 Return New ServerReplyContext(result, "Post Receipt on Account", "").ToServerReplyContext
             Else
                 Return New ServerReplyContext(result, "Post Receipt on Account", "").ToServerReplyContext
             End If
         Else
-            Utilities.DisplayErrorMessage("Post DL Invoice", "Payment Schedule Page Layout is not configured correctly")
+            BaseViewModel.DisplayErrorMessage("Post DL Invoice", "Payment Schedule Page Layout is not configured correctly")
             Return New ServerReplyContext
         End If
     End Function

@@ -59,15 +59,5 @@ Partial Public Class ContactLedgerViewModelCollection
 
     End Function
 
-    Public Async Function SendPrintCreditEmailAsync(ByVal DLInvoiceViewModel As DLInvoiceViewModel) As Task(Of ServerReplyContext)
-        Dim ServerReply As New ServerReplyContext
-        Dim ContactActivityProxy As New ContactActivityProxy
-        With DLInvoiceViewModel
-            Await ContactActivityProxy.SendCreditMemoToUser(.Debtor, .Ledger)
-
-        End With
-
-
-    End Function
 
 End Class

@@ -124,6 +124,17 @@ Partial Public Class ContactLedgerViewModelCollection
         End With
     End Function
 
+
+    Public Async Function SendPrintCreditEmailAsync(ByVal DLInvoiceViewModel As DLInvoiceViewModel) As Task(Of ServerReplyContext)
+        Dim ServerReply As New ServerReplyContext
+        Dim ContactActivityProxy As New ContactActivityProxy
+        With DLInvoiceViewModel
+            ServerReply = Await ContactActivityProxy.SendCreditMemoToUser(.Debtor, .Ledger)
+
+        End With
+
+        Return ServerReply
+    End Function
 #End Region
 
 

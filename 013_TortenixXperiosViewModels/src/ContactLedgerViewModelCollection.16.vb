@@ -55,6 +55,17 @@ Partial Public Class ContactLedgerViewModelCollection
         End Using
     End Function
 
+    Private Async Function PostReallocationFunction(parameters As PostTransactionViewModel) As Task
+        If parameters.UpdateInProgress = True Then Return
+        parameters.UpdateInProgress = True
+        Dim loadResponse = Await PostReallocationAsync(parameters)
+        ' A failed reallocation leaves the panel open and shows no message.
+        If loadResponse.Success = True Then
+            Me.DisplayContainerViewModel.FlyinPanelShow = False
+        End If
+        parameters.UpdateInProgress = False
+    End Function
+
     Private Sub PostDLRefundFunction(parameters As PostDLRefundViewModel, refund As DLRefundViewModel)
         If Not parameters.UpdateInProgress Then
             parameters.UpdateInProgress = True

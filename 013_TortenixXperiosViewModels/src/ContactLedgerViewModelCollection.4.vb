@@ -14,6 +14,8 @@ Partial Public Class ContactLedgerViewModelCollection
     ''' </summary>
     Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)
 
+        Dim NewCommand = Param
+
         Select Case CStr(Param)
 
             Case "ReAllocate"
@@ -21,6 +23,26 @@ Partial Public Class ContactLedgerViewModelCollection
 
             Case "PostRefund"
                 Return PreparePostDLRefund().ToCommandReplyContext(True)
+
+            Case "PostInvoice"
+                Return PreparePostDLInvoice().ToCommandReplyContext(True)
+
+            Case "PostAdjustmentDebit", "PostAdjustmentCredit"
+                Return PreparePostDLAdjustment(CStr(Param)).ToCommandReplyContext(True)
+
+            Case "PostReceipt"
+                Return (Await PreparePostDLReceiptAsync()).ToCommandReplyContext(True)
+
+            Case "PostReturnedReceipt"
+                Return (Await PostDelegateReturnedReceiptAsync(CType(CurrentListViewModel, DLInvoiceViewModel))).ToCommandReplyContext(True)
+
+            Case "ToggleInvoiceStatus"
+                ' The status is read and toggled on the invoice's own record.
+                Dim lInvoice = CType(CurrentListViewModel, DLInvoiceViewModel)
+                Dim lLoaded = Await lInvoice.EnsureItemLoadedAsync()
+                If Not lLoaded.Success Then Return lLoaded.ToCommandReplyContext(True)
+                Await lInvoice.ToggleInvoiceStatusAsync()
+                Return New CommandReplyContext(True)
 
             Case "ExportStatement"
                 Return ExportStatement().ToCommandReplyContext(True)
@@ -31,6 +53,9 @@ Partial Public Class ContactLedgerViewModelCollection
 
             Case "ViewInvoice"
                 Return (Await ViewInvoiceAsync(CType(CurrentListViewModel, DLInvoiceViewModel))).ToCommandReplyContext(True)
+
+            Case "EmailCreditLink"
+                Return (Await SendPrintCreditEmailAsync(CType(CurrentListViewModel, DLInvoiceViewModel))).ToCommandReplyContext(True)
 
             Case "ViewCredit"
                 Return (Await ViewCreditAsync(CType(CurrentListViewModel, DLInvoiceViewModel))).ToCommandReplyContext(True)
@@ -79,6 +104,33 @@ Partial Public Class ContactLedgerViewModelCollection
             Case "ResetSchedule"
                 Return (Await ResetPaymentScheduleLineAsync(CType(CurrentListViewModel, DLInvoiceViewModel).PaymentScheduleViewModel.PaymentScheduleLineViewModelCollection.CurrentListViewModel)).ToCommandReplyContext(True)
 
+            'Prepare Invoice
+            Case "PrepareInvoice"
+
+                'Create the Invoice
+                Dim ServerReply = Await PreparePostInvoiceAsync()
+                If ServerReply.Success Then
+
+                    ' Only entries whose exact type is DLInvoiceViewModel are renamed. A key
+                    ' containing "Prepared" on document reference INV100 becomes
+                    ' "Approve-INV100".
+                    VmList.Where(Function(x) x.GetType Is GetType(DLInvoiceViewModel) AndAlso
+            CType(x, DLInvoiceViewModel).ExternalKey.Contains("Prepared")
+           ).ForEach(Sub(x) CType(x, DLInvoiceViewModel).ExternalKey = "Approve-" & CType(x, DLInvoiceViewModel).Invoice.DocumentReferenceNumber)
+
+                    'Otherwise
+                    Return New CommandReplyContext With {
+                .CollectionUpdate = True, .Success = True
+            }
+                Else
+                    Return ServerReply.ToCommandReplyContext
+                End If
+
+            Case "PrepareAdjustment"
+
+                ' NewCommand is passed as a String, so here it is always "PrepareAdjustment".
+                Return (Await PrepareAdjustmentAsync(NewCommand)).ToCommandReplyContext
+
             Case "BestAllocate"
                 Return (Await BestAllocateAsync()).ToCommandReplyContext(True)
 
@@ -105,6 +157,12 @@ Partial Public Class ContactLedgerViewModelCollection
             Select Case _rootvm.SelectedTabIndex
                 Case TabsEnum.TabPosts
                     If _rootvm.DebtorViewModel.SelectedTabIndex = DebtorViewModel.TabIndexEnum.TabInvoices Then Return True
+                Case TabsEnum.TeacherTab
+                    If _rootvm.TeacherViewModel.SelectedTabIndex = TeacherTabsEnum.Invoices Then Return True
+                Case TabsEnum.SchoolTab
+                    If _rootvm.SchoolViewModel.SelectedTabIndex = SectionTabsEnum.Invoices Then Return True
+                Case TabsEnum.SocietyTab
+                    If _rootvm.CentreViewModel.SelectedTabIndex = SectionTabsEnum.Invoices Then Return True
             End Select
         End If
 

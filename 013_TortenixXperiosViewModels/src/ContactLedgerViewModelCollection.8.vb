@@ -30,7 +30,7 @@ Partial Public Class ContactLedgerViewModelCollection
                 If ServerReply.Success Then
                     For Each Lookup In ServerReply.ModelList
                         'Check on the DLAdjustmentHeaderType.DLAdjustmentDebtor
-                        If VmList.Any(Function(x) x.TransID = Lookup.TransID) Then
+                        If VmList.Any(Function(x) x.CheckInternalURLKey(Lookup)) Then
                         Else
                             ' Created only when no existing entry matches CheckInternalURLKey,
                             ' so a repeated load adds no duplicates. The instance is kept in
@@ -51,7 +51,7 @@ Partial Public Class ContactLedgerViewModelCollection
                     For Each Lookup In ServerReply.ModelList
 
                         'Check on the DLReceiptHeaderType.DLReceiptDebtor
-                        If VmList.Any(Function(x) x.TransID = Lookup.TransID) Then
+                        If VmList.Any(Function(x) x.CheckInternalURLKey(Lookup)) Then
                         Else
                             Dim NewViewModel = New DLReceiptViewModel(Me, True, Nothing, New LKDLReceiptViewModel With {
                                     .LKDLReceiptModel = Lookup}, False)
@@ -69,7 +69,7 @@ Partial Public Class ContactLedgerViewModelCollection
                     For Each Lookup In ServerReply.ModelList
 
                         'Check on the DLRefundDebtor
-                        If VmList.Any(Function(x) x.TransID = Lookup.TransID) Then
+                        If VmList.Any(Function(x) x.CheckInternalURLKey(Lookup)) Then
                         Else
                             Dim NewViewModel = New DLRefundViewModel(Me, True, Nothing, New LKDLRefundViewModel With {
                                     .LKDLRefundModel = Lookup}, False)
@@ -89,7 +89,7 @@ Partial Public Class ContactLedgerViewModelCollection
                     For Each Lookup In ServerReply.ModelList
 
                         'Check on the DLJournalHeaderType.DLJournalDebtor
-                        If VmList.Any(Function(x) x.TransID = Lookup.TransID) Then
+                        If VmList.Any(Function(x) x.CheckInternalURLKey(Lookup)) Then
                         Else
                             Dim NewViewModel = New DLJournalViewModel(Me, True, Nothing, New LKDLJournalViewModel With {
                                     .LKDLJournalModel = Lookup}, False)
@@ -102,7 +102,8 @@ Partial Public Class ContactLedgerViewModelCollection
 
         End If
 
-        Return New ServerReplyContext
+        ' Only ServerMessage is set on the reply returned after a load or a skipped load.
+        Return New ServerReplyContext With {.ServerMessage = ""}
 
     End Function
 
@@ -115,6 +116,83 @@ Partial Public Class ContactLedgerViewModelCollection
 
 #Region "Invoice or Credit Document"
 
+    Private Async Function PreparePostInvoiceAsync() As Task(Of ServerReplyContext)
+
+        ' Due debtors are loaded for every ReceivableViewModel (exact type only) before the
+        ' first entry is examined.
+        For Each RelatedDueDebtor In VmList.Where(Function(x) x.GetType Is GetType(ReceivableViewModel))
+            Await CType(RelatedDueDebtor, ReceivableViewModel).EnsureDueDebtorLoadedAsync()
+        Next
+
+        'Transition all related Documents to Posted
+        If CType(VmList.FirstOrDefault, DLInvoiceViewModel).ViewType = LedgerDocumentType.Invoice Then
+
+
+
+        End If
+
+        Return New ServerReplyContext
+
+    End Function
+    Private Async Function PostDLInvoiceAsync(ByVal PostTransactionViewModel As PostTransactionViewModel) As Task(Of ServerReplyContext)
+
+        'Transition all related Documents to Posted
+        For Each ReferenceType In VmList
+
+            ' Each entry gets its own ScreenUpdate. It collects every state change below and
+            ' is flushed once, after the shared debtor update.
+            Dim ScreenUpdate As New UnitOfScreenUpdate
+            ' Every entry gets these three states in this order before being approved.
+            ReferenceType.AlterState("NotProcessed", ScreenUpdate)
+            ReferenceType.AlterState("FullAllocation", ScreenUpdate)
+            ReferenceType.AlterState("ZeroNotTakenUpInvoice", ScreenUpdate)
+
+            If ReferenceType.GetType Is GetType(DLInvoiceViewModel) Then
+
+                'Validate the Post Transaction
+                Dim InvoiceTransaction As DLInvoiceViewModel = ReferenceType
+                With InvoiceTransaction
+
+                    .AlterState("Prepared", ScreenUpdate)
+
+                    'Calculate all Invoice Values
+                    Dim ServerReply = Await .UpdateRelatedTransTotalsAsync()
+                    ' Approved is set next whether or not the totals update succeeded.
+                    If ServerReply.Success Then
+                    End If
+
+                    .AlterState("Approved", ScreenUpdate)
+                End With
+
+
+                'Process through to a Ledger event
+                Await InvoiceTransaction.UpdateDebtorSharedAsync
+            Else
+                'Approve all vms
+                ReferenceType.AlterState("Approved", ScreenUpdate)
+
+                'Process through to a Ledger event
+                Await CType(ReferenceType, IContactLedgerViewModel).UpdateDebtorSharedAsync
+            End If
+
+            ScreenUpdate.ProcessUpdateScreenProperties()
+
+        Next
+
+        'Process back to the document unit of work being proxied via the DL/LK relationship
+        'Post the Document change
+        Dim PostServerReply = Await CType(VmList(0), DLBaseViewModel).PostDocumentAsync()
+        If PostServerReply.Success Then
+        Else
+            ' Every entry has already been approved and shared before this post. A failed post
+            ' returns its reply, but those state changes stay in place.
+            Return PostServerReply.ToServerReplyContext
+        End If
+
+        Return New ServerReplyContext With {
+.Success = True
+}
+    End Function
 
 #End Region
 
@@ -150,6 +228,30 @@ Partial Public Class ContactLedgerViewModelCollection
 
 #Region "Prepare Adjustment"
 
+    Private Async Function PrepareAdjustmentAsync(ByVal Param As String) As Task(Of ServerReplyContext)
+
+        ' The adjustment is added to VmList directly and built from an empty
+        ' LKDLAdjustmentViewModel. Its last argument is True, where the lookups pass False.
+        VmList.Add(New DLAdjustmentViewModel(Me, True, Nothing, New LKDLAdjustmentViewModel, True))
+
+    End Function
+
+    Public Async Function PostDLAdjustmentAsync(ByVal DLAdjustmentViewModel As DLAdjustmentViewModel) As Task(Of ServerReplyContext)
+
+        'Process back to the document unit of work being proxied via the DL/LK relationship
+        'Post the Document change
+        Dim PostServerReply = Await CType(VmList(0), DLBaseViewModel).PostDocumentAsync()
+        If PostServerReply.Success Then
+        Else
+            ' The failed reply is returned as it is, without conversion.
+            Return PostServerReply
+        End If
+
+        Return New ServerReplyContext With {
+        .Success = True
+    }
+
+    End Function
 
 
 #End Region

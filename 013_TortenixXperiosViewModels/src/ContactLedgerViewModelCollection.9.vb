@@ -143,16 +143,6 @@ Partial Public Class ContactLedgerViewModelCollection
         Return New ServerReplyContext
     End Function
 
-    Private Async Function PostReallocationFunction(parameters As PostTransactionViewModel) As Task
-        If parameters.UpdateInProgress = True Then Return
-        parameters.UpdateInProgress = True
-        Dim loadResponse = Await PostReallocationAsync(parameters)
-        ' A failed reallocation leaves the panel open and shows no message.
-        If loadResponse.Success = True Then
-            Me.DisplayContainerViewModel.FlyinPanelShow = False
-        End If
-        parameters.UpdateInProgress = False
-    End Function
 #End Region
 
 #End Region

@@ -46,17 +46,6 @@ Partial Public Class DLInvoiceViewModel
             CurrentDebtor = svm
         End If
     End Function
-    Public Async Function ToggleInvoiceStatusAsync() As Task
-        ' Nothing is saved unless ToggleStatus returns True.
-        If CurrentInvoice.ToggleStatus Then
-            Dim response = Await CurrentInvoice.SaveRecordAsync
-            ' The summary values and Transitioned are only refreshed after a successful save.
-            If response.Success Then
-                RefreshInvoiceSummaryValues()
-                RaisePropertyChanged("Transitioned")
-            End If
-        End If
-    End Function
     Private Async Function LoadAssociatedTransactionsAsync() As Task
         ' Receipts and adjustments are matched on InvoiceId, and refunds and event bookings on
         ' AssociatedTransactionId. All four go into the same collection between RegisterWork

@@ -415,6 +415,17 @@ Partial Public Class DLInvoiceViewModel
     Protected Friend Async Function EnsureDebtorLoadedAsync() As Task
         Await EnsureDebtor_DebtorLKLoadedAsync()
     End Function
+    Public Async Function ToggleInvoiceStatusAsync() As Task
+        ' Nothing is saved unless ToggleStatus returns True.
+        If CurrentInvoice.ToggleStatus Then
+            Dim response = Await CurrentInvoice.SaveRecordAsync
+            ' The summary values and Transitioned are only refreshed after a successful save.
+            If response.Success Then
+                RefreshInvoiceSummaryValues()
+                RaisePropertyChanged("Transitioned")
+            End If
+        End If
+    End Function
     Private Async Function LoadAssociatedTransactionsAsync() As Task
         ' Receipts, adjustments and refunds allocated to this invoice go into the related
         ' transaction collection. The flag is set only after a successful load, so Payments

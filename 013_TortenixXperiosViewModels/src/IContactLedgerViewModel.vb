@@ -126,6 +126,9 @@ Public Interface IContactLedgerViewModel
 
     'Functions
     Function EnsureLedgerItemLoadedAsync() As Task(Of ServerReplyContext)
+    Function CheckInternalURLKey(Lookup As Tortenix.Xperios.Core.ILKRowBaseModel) As Boolean
+    Sub AlterState(State As String, ScreenUpdate As UnitOfScreenUpdate)
+    Function UpdateDebtorSharedAsync() As Task
 
     ReadOnly Property Allocated_Colour As TortenixCoreEnums.StandardColoursEnum
     ReadOnly Property Credit_ColLabel As String

@@ -6,6 +6,18 @@ Public Class CommandReplyContext
     Public Property ErrorTitle As String
 
     ''' <summary>
+    ''' The command changed the collection's list, so its views are to be refreshed.
+    ''' </summary>
+    Public Property CollectionUpdate As Boolean
+
+    ''' <summary>
+    ''' A processed command's success reply, for callers that set its values by name.
+    ''' </summary>
+    Sub New()
+        Me.New(True)
+    End Sub
+
+    ''' <summary>
     ''' Success reply. The error state is cleared, so CommandProcessed is the only value the
     ''' caller chooses.
     ''' </summary>

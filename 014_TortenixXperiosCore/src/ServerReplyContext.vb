@@ -35,6 +35,23 @@ Public Class ServerReplyContext
     End Sub
 
     ''' <summary>
+    ''' A reply that reports another reply's outcome; a failure is re-titled with ErrorTitle (as the
+    ''' posting calls report a posting result "on account").
+    ''' </summary>
+    Public Sub New(Reply As ServerReplyContext, ErrorTitle As String, ResultInformation As String)
+        Me.New()
+        If Not Reply.Success Then SetError(ErrorTitle, Reply, ResultInformation)
+    End Sub
+
+    ''' <summary>
+    ''' The reply of a posted transaction: a failed posting is re-titled with the transaction type
+    ''' it was posted as; a successful one reports success.
+    ''' </summary>
+    Public Shared Function SharedSetTransactionError(Reply As ServerReplyContext, ErrorTitle As String, TransactionType As Integer) As ServerReplyContext
+        Return New ServerReplyContext(Reply, ErrorTitle & " (" & TransactionType & ")", "")
+    End Function
+
+    ''' <summary>
     ''' A new reply that reports success.
     ''' </summary>
     Public Shared ReadOnly Property Successful As ServerReplyContext
@@ -57,6 +74,12 @@ Public Class ServerReplyContext
 
     <DataMember>
     Public Property Abort As Boolean Implements IServerReplyContext.Abort
+
+    ''' <summary>
+    ''' The server's message to the user, if it sent one.
+    ''' </summary>
+    <DataMember>
+    Public Property ServerMessage As String = ""
 
     ''' <summary>
     ''' Whether the reply was abandoned (Abort), under the name the fee calculation's callers read.
@@ -85,7 +108,7 @@ Public Class ServerReplyContext
     ''' InternetConnection is not copied, so the result always reports True. Success set by the
     ''' constructor is then overwritten from this reply.
     ''' </summary>
-    Public Function ToCommandReplyContext(CommandProcessed As Boolean) As CommandReplyContext
+    Public Function ToCommandReplyContext(Optional CommandProcessed As Boolean = True) As CommandReplyContext
         Dim Reply As New CommandReplyContext(CommandProcessed)
 
         Reply.Success = Success

@@ -62,6 +62,8 @@ Public Class XperiosEnums
 		TransInvoice = DebtorLedgerInvoice
 		ledgTrans_Receipt = DebtorLedgerReceipt
 		ledgTrans_Adjust = DebtorLedgerJournal
+		' A receipt taken on a credit card authority: a way of posting a receipt, no stored ledger code.
+		ttCreditCardAuthority = 521
 	End Enum
 
 	''' <summary>

@@ -120,6 +120,14 @@ Public Class ContactActivityProxy
     Return rc
   End Function
 
+  ''' <summary>
+  ''' Asks the server to e-mail the debtor the credit memo of the ledger (an invoice's TransID).
+  ''' </summary>
+  Public Async Function SendCreditMemoToUser(ByVal Debtor As Guid, ByVal Ledger As Guid) As Task(Of ServerReplyContext)
+    Dim qs As String = $"Debtor={Debtor}&Ledger={Ledger}"
+    Return Await ExecuteAsync("ContactActivity/SendCreditMemoToUser", qs)
+  End Function
+
   Public Async Function CreateEmailAsync(ByVal UserID As Guid,
                                     ByVal FromEmail As String,
                                     ByVal ToEmail As String,

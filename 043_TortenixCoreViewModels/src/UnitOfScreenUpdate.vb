@@ -19,6 +19,29 @@ Public Class UnitOfScreenUpdate
 
     End Sub
 
+    ''' <summary>
+    ''' A unit with no busy display: it only collects the screen updates that changes queue on it
+    ''' (AddScreenUpdate), which ProcessUpdateScreenProperties then runs once.
+    ''' </summary>
+    Sub New()
+    End Sub
+
+    Private ReadOnly ScreenUpdates As New List(Of Action)
+
+    Public Sub AddScreenUpdate(ScreenUpdate As Action)
+        ScreenUpdates.Add(ScreenUpdate)
+    End Sub
+
+    ''' <summary>
+    ''' Runs the queued screen updates in the order they were queued, and empties the queue.
+    ''' </summary>
+    Public Sub ProcessUpdateScreenProperties()
+        For Each ScreenUpdate In ScreenUpdates
+            ScreenUpdate.Invoke()
+        Next
+        ScreenUpdates.Clear()
+    End Sub
+
     Public Sub AbortScreenUpdate()
         Me.UpdateableViewModel.EndScreenUpdate()
     End Sub
@@ -36,7 +59,7 @@ Public Class UnitOfScreenUpdate
     Protected Overridable Sub Dispose(disposing As Boolean)
         ' InvokeEndScreenUpdate runs only on the first Dispose.
         If Not Me.disposedValue Then
-            If disposing Then
+            If disposing AndAlso Me.UpdateableViewModel IsNot Nothing Then
                 Me.UpdateableViewModel.InvokeEndScreenUpdate()
             End If
         End If

@@ -151,6 +151,8 @@ Partial Public Class DataServer
                     Case "azureblobmanager/readtext", "azureblobmanager/savetext", "azureblobmanager/readbytearray", "azureblobmanager/savebytearray", "azureblobmanager/deleteblob", "azureblobmanager/listtortenixcontainer", "azureblobmanager/getcontainersecureuri", "azureblobmanager/getconnectionstring" : Return BlobRoute(Action, Query, Body)
                     Case "contactactivityattachment/lookuplist"
                         Return LookupList(Db, "ContactActivityAttachment", "AttachmentName", Body)
+                    Case "contactactivity/sendcreditmemotouser"
+                        Return SendCreditMemo(Db, Query)
                     Case "zendevioad/getuserbyid", "zendevioad/createuser"
                         Return ServeDirectory(Db, Action, Query, Body)
                 End Select

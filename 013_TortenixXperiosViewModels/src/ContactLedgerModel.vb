@@ -1,0 +1,81 @@
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.Models
+
+''' <summary>
+''' The posting steps of a contact's ledger (ContactLedgerViewModelCollection.ContactLedgerModel):
+''' a payment's values worked out for the account it credits or debits, a receipt added to the
+''' ledger on account, and an invoice line flagged as processed. What they add stands in the ledger
+''' as new entries, which the ledger's save stores.
+''' </summary>
+Public Class ContactLedgerModel
+
+    Private ReadOnly Ledger As ContactLedgerViewModelCollection
+
+    Public Sub New(Ledger As ContactLedgerViewModelCollection)
+        Me.Ledger = Ledger
+    End Sub
+
+    ''' <summary>
+    ''' A payment into the account: the whole value is posted and allocated.
+    ''' </summary>
+    Public Sub CreditAccount(Posting As PostAccountsIntegrationModel)
+        Posting.PostingValue1 = Posting.TransValue
+        Posting.PostingValue2 = Posting.TransValue
+    End Sub
+
+    ''' <summary>
+    ''' A payment out of the account (a zero or negative value): the value is posted as it is and
+    ''' nothing is allocated.
+    ''' </summary>
+    Public Sub DebitAccount(Posting As PostAccountsIntegrationModel)
+        Posting.PostingValue1 = Posting.TransValue
+        Posting.PostingValue2 = 0
+    End Sub
+
+    ''' <summary>
+    ''' Adds a receipt of PostingValue1 on PostingDate to the ledger's debtor, on account (allocated
+    ''' to no invoice); a card authority receipt is taken by card. The reply carries the receipt's
+    ''' TransID, or the error when the ledger has no debtor or nothing to post.
+    ''' </summary>
+    Public Function PostReceiptAddition(CurrencyID As Integer, PostingValue1 As Decimal, PostingValue2 As Decimal,
+                                        PaymentScheduleID As Guid, PaymentScheduleLineID As Guid, PostingDate As Date,
+                                        Optional CreditCardAuthority As Boolean = False) As PostAccountsIntegrationModel
+        Dim Result As New PostAccountsIntegrationModel With {.CurrencyID = CurrencyID, .PostingValue1 = PostingValue1, .PostingValue2 = PostingValue2,
+            .PostingDate = PostingDate, .TransValue = PostingValue1,
+            .TransactionType = If(CreditCardAuthority, XperiosEnums.TransTypeEnum.ttCreditCardAuthority, XperiosEnums.TransTypeEnum.DebtorLedgerReceipt)}
+        Dim Debtor As Guid = If(Ledger.DebtorViewModel?.Debtor, If(Ledger.CurrentListViewModel?.Debtor, Guid.Empty))
+        If Debtor = Guid.Empty Then
+            Result.SetError("Post Receipt", "The ledger has no debtor to post the receipt to")
+            Return Result
+        End If
+        If PostingValue1 = 0 Then
+            Result.SetError("Post Receipt", "There is no value to post")
+            Return Result
+        End If
+        Dim Receipt As New DLReceiptModel With {.TransID = Guid.NewGuid, .TransType = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt, .Debtor = Debtor,
+            .TransDate = PostingDate, .TransValue = PostingValue1, .Status = "A", .Narrative = "Receipt on Account",
+            .ReceiptType = If(CreditCardAuthority, DLReceiptModel.ReceiptTypeEnum.Card, DLReceiptModel.ReceiptTypeEnum.Cash)}
+        Dim ReceiptViewModel As New DLReceiptViewModel(Ledger, True, Receipt)
+        Result.TransID = Receipt.TransID
+        Return Result
+    End Function
+
+    ''' <summary>
+    ''' Flags an invoice line as processed (status P) in the ledger it stands in.
+    ''' </summary>
+    Public Sub UpdateDeliveryInvoiceLine(DLInvoiceLineViewModel As DLInvoiceLineViewModel, Scope As Integer)
+        If DLInvoiceLineViewModel Is Nothing Then Return
+        DLInvoiceLineViewModel.Status = "P"
+    End Sub
+
+End Class
+
+''' <summary>
+''' The scopes a ledger posting step works in.
+''' </summary>
+Public Module LedgerPostingScopes
+    ''' <summary>
+    ''' The contact's whole ledger.
+    ''' </summary>
+    Public Const smgGlobal As Integer = 0
+End Module
