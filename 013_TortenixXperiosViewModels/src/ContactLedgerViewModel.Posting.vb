@@ -46,6 +46,20 @@ Partial Public Class ContactLedgerViewModel
     End Function
 
     ''' <summary>
+    ''' Puts the entry in a batch update (a list's UpdateListAsync): its record goes into ModelList, once
+    ''' (DoneUniqueIDList holds the entries already listed), and its TransID into UniqueIDList; an entry
+    ''' with no record, or none the action updates, adds nothing.
+    ''' </summary>
+    Public Function UpdateItemAsync(ObjectStateAction As Core.DataEnums.ObjectStateActionEnum, ModelList As IList, UniqueIDList As List(Of Guid), DoneUniqueIDList As List(Of Guid)) As Task(Of ServerReplyContext) Implements IContactLedgerViewModel.UpdateItemAsync
+        If ItemModelBase IsNot Nothing AndAlso ItemModelBase.IsUpdateRequired(ObjectStateAction) AndAlso Not DoneUniqueIDList.Contains(TransID) Then
+            ModelList.Add(ItemModelBase)
+            UniqueIDList.Add(TransID)
+            DoneUniqueIDList.Add(TransID)
+        End If
+        Return Task.FromResult(New ServerReplyContext)
+    End Function
+
+    ''' <summary>
     ''' Posts the document the entry belongs to: the ledger it stands in saves its changes.
     ''' </summary>
     Public Async Function PostDocumentAsync() As Task(Of ServerReplyContext) Implements DLBaseViewModel.PostDocumentAsync

@@ -129,6 +129,7 @@ Public Interface IContactLedgerViewModel
     Function CheckInternalURLKey(Lookup As Tortenix.Xperios.Core.ILKRowBaseModel) As Boolean
     Sub AlterState(State As String, ScreenUpdate As UnitOfScreenUpdate)
     Function UpdateDebtorSharedAsync() As Task
+    Function UpdateItemAsync(ObjectStateAction As Tortenix.Xperios.Core.DataEnums.ObjectStateActionEnum, ModelList As IList, UniqueIDList As List(Of Guid), DoneUniqueIDList As List(Of Guid)) As Task(Of ServerReplyContext)
 
     ReadOnly Property Allocated_Colour As TortenixCoreEnums.StandardColoursEnum
     ReadOnly Property Credit_ColLabel As String

@@ -215,6 +215,20 @@ Partial Public Class DLReceiptProxy
     ''' default reply without calling the service. A list where nothing changed still calls the
     ''' service, with an empty list.
     ''' </summary>
+    ''' <summary>
+    ''' Saves the receipts (UpdateDLReceiptModelListAsync) and returns them as saved, or the save's error.
+    ''' </summary>
+    Public Async Function UpdateDLReceiptsReturnDataAsync(ByVal DLReceiptModels As List(Of DLReceiptModel)) As Task(Of ServerModelListReplyContext(Of DLReceiptModel))
+        Dim Reply As New ServerModelListReplyContext(Of DLReceiptModel)
+        Dim Saved = Await UpdateDLReceiptModelListAsync(DLReceiptModels)
+        If Saved.Success Then
+            Reply.ModelList = DLReceiptModels
+        Else
+            Reply.SetError("Update Receipts", Saved)
+        End If
+        Return Reply
+    End Function
+
     Public Async Function UpdateDLReceiptModelListAsync(ByVal DLReceiptModels As List(Of DLReceiptModel)) As Task(Of ServerReplyContext)
 
         If DLReceiptModels.Count > 0 Then
