@@ -1,4 +1,4 @@
-Imports Tortenix.Xperios.Core
+﻿Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Imports System.Threading.Tasks
 Imports Tortenix.Xperios.DataProxy
@@ -850,45 +850,35 @@ Partial Public Class DLInvoiceViewModel
     End Sub
 
     '' Special overload for paged VMs
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+    Public Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
 
-        ' The item is fetched only when no item model is held yet.
-        If Me.ItemModel IsNot Nothing Then Return New ServerReplyContext
-        Return Await GetItemAsync(Me.TransID, Me.IncludeDependantsMask)
-
-    End Function
-
-    Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-
-        ' Me.ItemModel.ID is read before the call, so a Nothing ItemModel throws here.
-        Return Await GetItemAsync(Me.ItemModel.TransID, IncludeDependantsMask)
+        ' Returns the helper's task directly, so callers await it to know the item model is
+        ' loaded.
+        EnsureItemLoadedAsync = ViewModelHelper.EnsureItemLoadedAsync(Me.ItemModel, "")
 
     End Function
 
-    Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
+    Public Overrides Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
+
+        ' Me.ItemModel.ID is read before the call, so a Nothing ItemModel throws here at once
+        ' rather than through the returned task.
+        GetItemAsync = ViewModelHelper.GetItemAsync_Main(Me.ItemModel, IncludeDependantsMask, Me.Label, Me.ItemModel.TransID)
+
+    End Function
+
+    Public Overrides Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 
         ' Same as the overload above, but takes the ID from the caller instead of from ItemModel.
-        BeforeGetItem()
-        Dim Reply As ServerModelReplyContext(Of DLInvoiceModel) = Await New DLInvoiceProxy(UseMaster, False).GetDLInvoiceModelAsync(ID, IncludeDependantsMask)
-        If Reply.Success AndAlso Reply.Model IsNot Nothing Then
-            ' Modified is cleared only after the linked tables and the after-load hook have run.
-            ItemModel = Reply.Model
-            Await GetLinkedTablesAsync()
-            Await AfterGetItemAsync()
-            Modified = False
-        End If
-        Return Reply.ToServerReplyContext()
+        GetItemAsync = ViewModelHelper.GetItemAsync_Main(Me.ItemModel, IncludeDependantsMask, Me.Label, ID)
 
     End Function
 
     ''' <summary>
-    ''' Visible only to derived types and this assembly, and works on the current ItemModel: the
-    ''' invoice lines it holds are loaded into DLInvoiceLineViewModelCollection.
+    ''' Visible only to derived types and this assembly, and works on the current ItemModel.
     ''' </summary>
-    Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
+    Protected Friend Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
 
-        If Me.ItemModel IsNot Nothing Then Await Me.DLInvoiceLineViewModelCollection.LoadDependantListAsync(Me.ItemModel.DLInvoiceLineModels)
-        Return New ServerReplyContext
+        GetLinkedTablesAsync = ViewModelHelper.GetLinkedTablesAsync(Me.ItemModel)
 
     End Function
 

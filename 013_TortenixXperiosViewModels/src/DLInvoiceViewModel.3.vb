@@ -56,11 +56,9 @@ Public Partial Class DLInvoiceViewModel
     Public Async Function UpdateLKDataAsync(ByVal DLInvoiceProxy As DLInvoiceProxy) As Task
 
 
-        ' Reads this invoice's lookup row again through the given proxy; after a failed read the
-        ' lookup keeps its old row.
-        If Me.LKDLInvoiceViewModel Is Nothing Then Me.InitLookupViewModel()
-        Dim Reply = Await DLInvoiceProxy.DLInvoiceLookupItemAsync(Me.TransID)
-        If Reply.Success Then Me.LKDLInvoiceViewModel.LKDLInvoiceModel = Reply.Model
+        ' Only the proxy's CLGIPLink reaches the base method. A null proxy raises
+        ' NullReferenceException here, before anything is awaited.
+        Await MyBase.UpdateLKDataAsync(DLInvoiceProxy.CLGIPLink)
 
     End Function
 

@@ -744,9 +744,18 @@ Partial Public Class DLInvoiceViewModel
 #Region "tblDebtor"
 
     ''' <summary>
-    ''' A cached lookup whose ID matches Debtor is reused; on failure the previous lookup stays.
+    ''' This overload always passes -1. A caller that needs a different argument must call the
+    ''' overload directly.
     ''' </summary>
     Public Async Function EnsureDebtor_DebtorLKLoadedAsync() As System.Threading.Tasks.Task
+        Await EnsureDebtor_DebtorLKLoadedAsync(-1)
+    End Function
+    ''' <summary>
+    ''' A cached lookup whose ID matches Debtor is reused; on failure the previous lookup stays.
+    ''' IncludeDependantsMask: the dependants read with the lookup row (-1 all); the lookup row
+    ''' read here has none.
+    ''' </summary>
+    Public Async Function EnsureDebtor_DebtorLKLoadedAsync(IncludeDependantsMask As Integer) As System.Threading.Tasks.Task
         If Me.m_Debtor_DebtorLK IsNot Nothing AndAlso Me.m_Debtor_DebtorLK.ID = Me.Debtor Then Exit Function
         Dim reply = Await New Tortenix.Xperios.DataProxy.DebtorProxy(UseMaster, False).DebtorLookupItemAsync(Me.Debtor)
         If Not reply.Success Then

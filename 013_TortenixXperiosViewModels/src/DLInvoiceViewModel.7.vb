@@ -178,11 +178,27 @@ Public Partial Class DLInvoiceViewModel
 
 #Region "LK PaymentSchedule"
     Public Overloads Async Function EnsurePaymentSchedule_PaymentScheduleLKLoadedAsync() As Task
-        ' With no schedule ID there is nothing to load. A cached lookup whose ID matches is
-        ' reused; on failure the previous lookup stays.
-        If Me.PaymentSchedule Is Nothing Then Exit Function
-        If Me.m_PaymentSchedule_PaymentScheduleLK IsNot Nothing AndAlso Me.m_PaymentSchedule_PaymentScheduleLK.ID = Me.PaymentSchedule.Value Then Exit Function
-        Dim reply = Await New Tortenix.Xperios.DataProxy.PaymentScheduleProxy(UseMaster, False).PaymentScheduleLookupItemAsync(Me.PaymentSchedule.Value)
+        ' With no schedule ID there is nothing to load, so this returns without calling the ID
+        ' overload.
+        If Me.PaymentSchedule_PaymentScheduleID Is Nothing = True Then Exit Function
+        Await Me.EnsurePaymentSchedule_PaymentScheduleLKLoadedAsync(Me.PaymentSchedule_PaymentScheduleID)
+    End Function
+    ''' <summary>
+    ''' The schedule the invoice is paid by: its PaymentSchedule.
+    ''' </summary>
+    Public ReadOnly Property PaymentSchedule_PaymentScheduleID As Guid?
+        Get
+            Return Me.PaymentSchedule
+        End Get
+    End Property
+    ''' <summary>
+    ''' Loads the schedule lookup for PaymentScheduleID. A cached lookup whose ID matches is
+    ''' reused; on failure the previous lookup stays.
+    ''' </summary>
+    Public Overloads Async Function EnsurePaymentSchedule_PaymentScheduleLKLoadedAsync(PaymentScheduleID As Guid?) As Task
+        If PaymentScheduleID Is Nothing Then Exit Function
+        If Me.m_PaymentSchedule_PaymentScheduleLK IsNot Nothing AndAlso Me.m_PaymentSchedule_PaymentScheduleLK.ID = PaymentScheduleID.Value Then Exit Function
+        Dim reply = Await New Tortenix.Xperios.DataProxy.PaymentScheduleProxy(UseMaster, False).PaymentScheduleLookupItemAsync(PaymentScheduleID.Value)
         If Not reply.Success Then
             BaseViewModel.DisplayErrorMessage("Lookup PaymentSchedule", reply.ErrorContext, Nothing)
             Exit Function

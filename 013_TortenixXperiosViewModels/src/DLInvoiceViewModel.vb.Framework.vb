@@ -18,7 +18,7 @@ Partial Public Class DLInvoiceViewModel
 
 		If DebtorViewModel Is Nothing = True Then
 
-			DebtorViewModel = New DebtorViewModel(True, Me.RootViewModel, Me, False)
+			DebtorViewModel = New DebtorViewModel(True, syncParentUpdateableViewModel:=ParentUpdateableViewModel, syncContainerViewModel:=ParentContainerViewModel, syncChildModel:=Me, False)
 
 			' The debtor lookup must be loaded before it is assigned to the view model.
 			Await EnsureDebtor_DebtorLKLoadedAsync()

@@ -1,0 +1,44 @@
+Imports Tortenix.Xperios.Core
+
+''' <summary>
+''' What the ledger documents' first-commit loaders call on the entry and the ledger: a lookup row
+''' read again through a proxy's link (DLInvoiceViewModel.UpdateLKDataAsync), and the ledger's
+''' work in progress (DLInvoiceViewModel.LoadAssociatedTransactionsAsync).
+''' </summary>
+Partial Public Class ContactLedgerViewModel
+
+    ''' <summary>
+    ''' Reads the entry's lookup row again (by its TransID) through LookupLink, a proxy's read of
+    ''' one lookup row (DLInvoiceProxy.CLGIPLink), and hands it to the entry (LookupRowRead); after
+    ''' a failed read the entry keeps its old row.
+    ''' </summary>
+    Public Async Function UpdateLKDataAsync(Of TLKModel As ILKRowBaseModel)(LookupLink As Func(Of Guid, Task(Of ServerLKModelReplyContext(Of TLKModel)))) As Task
+        Dim Reply = Await LookupLink(TransID)
+        If Reply.Success Then LookupRowRead(Reply.Model)
+    End Function
+
+    ''' <summary>
+    ''' Takes a lookup row UpdateLKDataAsync read into the entry's lookup; each document holds its own.
+    ''' </summary>
+    Protected Overridable Sub LookupRowRead(Model As Object)
+    End Sub
+
+End Class
+
+Partial Public Class ContactLedgerViewModelCollection
+
+    ''' <summary>
+    ''' Work on the ledger begins: shown busy while it runs, when ShowBusy.
+    ''' </summary>
+    Public Sub RegisterWork(ShowBusy As Boolean)
+        If ShowBusy Then StartScreenUpdate("Loading")
+    End Sub
+
+    ''' <summary>
+    ''' Work on the ledger ends: the busy display goes.
+    ''' </summary>
+    Public Sub UnRegisterWork()
+        EndScreenUpdate()
+    End Sub
+
+End Class
