@@ -42,3 +42,33 @@ Partial Public Class ContactLedgerViewModelCollection
     End Sub
 
 End Class
+
+Partial Public Class ContactLedgerViewModelCollection
+
+    ''' <summary>
+    ''' An invoice or credit, whose payment schedule counts towards the scheduled payments.
+    ''' </summary>
+    Private Function CreditOrInvoiceProvision(Entry As IContactLedgerViewModel) As Boolean
+        Return Entry.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice OrElse Entry.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerCredit
+    End Function
+
+    ''' <summary>
+    ''' A schedule paid in instalments, monthly (recurring) or termly (deferred to the terms).
+    ''' </summary>
+    Private Function DeferredOrRecurring(Schedule As PaymentScheduleViewModel) As Boolean
+        Return Schedule.InstallmentOption = Models.PaymentScheduleModel.InstallmentOptionEnum.Monthly OrElse Schedule.InstallmentOption = Models.PaymentScheduleModel.InstallmentOptionEnum.Termly
+    End Function
+
+    ''' <summary>
+    ''' A schedule line still to be taken: one already taken (Successful) is left out, as the
+    ''' debtor summary's ScheduledPayments leaves it out.
+    ''' </summary>
+    Private Function ExcludeSuspendedAndDisabled(Line As PaymentScheduleLineViewModel) As Boolean
+        Return Line.Status <> Models.PaymentScheduleLineModel.StatusEnum.Successful
+    End Function
+
+    Private Function SumAmount(Line As PaymentScheduleLineViewModel) As Decimal
+        Return Line.Amount
+    End Function
+
+End Class

@@ -52,18 +52,18 @@ Partial Public Class ContactLedgerViewModelCollection
 
         Dim value As Decimal = 0
 
-        For Each invoice As DLInvoiceViewModel In InvoiceList
+        For Each invoice As DLInvoiceViewModel In InvoiceList.Where(AddressOf CreditOrInvoiceProvision)
             If invoice.PaymentSchedule IsNot Nothing Then
                 Await invoice.LoadPaymentScheduleAsync()
             End If
         Next
 
 
-        For Each schedule As PaymentScheduleViewModel In PaymentScheduleViewModelCollection.VmList
+        For Each schedule As PaymentScheduleViewModel In PaymentScheduleViewModelCollection.VmList.Where(AddressOf DeferredOrRecurring)
             ' Only schedules with status "H" or "A" count towards the total.
             If schedule.Status = "H" Or schedule.Status = "A" Then
                 Await schedule.LoadPaymentScheduleLinesAsync()
-                value += schedule.PaymentScheduleLineViewModelCollection.VmList.Sum(Function(x) x.Amount)
+                value += schedule.PaymentScheduleLineViewModelCollection.VmList.Where(AddressOf ExcludeSuspendedAndDisabled).Sum(AddressOf SumAmount)
             End If
         Next
 

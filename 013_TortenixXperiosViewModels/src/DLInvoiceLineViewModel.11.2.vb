@@ -277,9 +277,11 @@ Partial Public Class DLInvoiceLineViewModel
                     ' Fire-and-forget load. The getter returns the cached lookup at once, and that
                     ' value is Nothing or belongs to the previous pupil until the load finishes.
                     ' Callers that need the current pupil should await
-                    ' EnsurePupilID_PupilLKLoadedAsync first. ParentCollection and its
-                    ' ParentUpdateableViewModel must be set whenever a load is started here.
-                    Task.Run(AddressOf EnsurePupilID_PupilLKLoadedAsync)
+                    ' EnsurePupilID_PupilLKLoadedAsync first. The line loads its own lookup (the
+                    ' ledger's owner, which the first form asked, cannot set it on the line).
+                    Task.Run(Async Function()
+                                 Await Me.EnsureLKLoadedAsync("PupilID_PupilLK", Me.PupilID)
+                             End Function)
                 End If
             Else
                 ' Clearing PupilID also drops the cached lookup, so every PupilID_ value below
@@ -306,12 +308,36 @@ Partial Public Class DLInvoiceLineViewModel
     End Property
 
     ''' <summary>
-    ''' Loads the pupil lookup for PupilID; a lookup already held for this PupilID is kept.
+    ''' Loads the pupil lookup only when PupilID is set and the cache is empty or holds another
+    ''' pupil. Otherwise it completes without doing any work.
     ''' </summary>
     Public Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
-        If Me.PupilID Is Nothing Then Exit Function
-        If Me.m_PupilID_PupilLK IsNot Nothing AndAlso Me.m_PupilID_PupilLK.ID = Me.PupilID.Value Then Exit Function
-        Dim Reply = Await New PupilProxy(Me.UseMaster, False).PupilLookupItemAsync(Me.PupilID.Value)
+        If PupilID IsNot Nothing Then
+            If Me.m_PupilID_PupilLK IsNot Nothing Then
+                If Me.m_PupilID_PupilLK.ID <> Me.PupilID Then
+                    ' The loader is asked for the lookup by the string key "PupilID_PupilLK", so
+                    ' renaming the property does not rename the request.
+                    Await Task.Run(Async Function()
+                                       Await Me.EnsureLKLoadedAsync("PupilID_PupilLK", Me.PupilID)
+                                       Return Nothing
+                                   End Function)
+                End If
+            Else
+                Await Task.Run(Async Function()
+                                   Await Me.EnsureLKLoadedAsync("PupilID_PupilLK", Me.PupilID)
+                                   Return Nothing
+                               End Function)
+            End If
+        End If
+    End Function
+    ''' <summary>
+    ''' Loads the lookup LookupName of the line for ID ("PupilID_PupilLK": the pupil); a lookup
+    ''' already held for ID is kept, and after a failed read the error is shown and the old one stays.
+    ''' </summary>
+    Public Async Function EnsureLKLoadedAsync(LookupName As String, ID As Guid?) As Task
+        If ID Is Nothing OrElse LookupName <> NameOf(PupilID_PupilLK) Then Exit Function
+        If Me.m_PupilID_PupilLK IsNot Nothing AndAlso Me.m_PupilID_PupilLK.ID = ID.Value Then Exit Function
+        Dim Reply = Await New PupilProxy(Me.UseMaster, False).PupilLookupItemAsync(ID.Value)
         If Not Reply.Success Then
             BaseViewModel.DisplayErrorMessage("Lookup Pupil", Reply.ErrorContext, Nothing)
             Exit Function

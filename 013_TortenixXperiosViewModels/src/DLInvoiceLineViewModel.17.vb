@@ -256,7 +256,11 @@ Public Partial Class DLInvoiceLineViewModel
                    ' lookup and returns "" for now. The callback sets LKPupilContactViewModel,
                    ' whose setter raises PupilName and PupilName_Visible so bindings read the
                    ' name again.
-                   Task.Run(AddressOf LoadPupilContactAsync)
+                   Task.Run(Async Function()
+                                Await GetLKContactViewModelAsync(ContactID:=PupilID, Callback:=Sub(lkpa As LKContactViewModel)
+                                                                                                   LKPupilContactViewModel = lkpa
+                                                                                               End Sub)
+                            End Function)
 
                End If
 
@@ -266,12 +270,13 @@ Public Partial Class DLInvoiceLineViewModel
        End Property
 
        ''' <summary>
-       ''' Loads the pupil's contact; on failure the existing LKPupilContactViewModel is left unchanged.
+       ''' Reads the contact ContactID names and hands it to Callback; on failure Callback is not
+       ''' called and the error is shown.
        ''' </summary>
-       Public Async Function LoadPupilContactAsync() As Task
-           Dim reply As ServerLKModelReplyContext(Of LKContactModel) = Await New Tortenix.Xperios.DataProxy.ContactProxy().ContactLookupItemAsync(PupilID.Value)
+       Public Async Function GetLKContactViewModelAsync(ContactID As Guid?, Callback As Action(Of LKContactViewModel)) As Task
+           Dim reply As ServerLKModelReplyContext(Of LKContactModel) = Await New Tortenix.Xperios.DataProxy.ContactProxy().ContactLookupItemAsync(ContactID.Value)
            If reply.Success Then
-               LKPupilContactViewModel = New LKContactViewModel With {.LKContactModel = reply.Model}
+               Callback(New LKContactViewModel With {.LKContactModel = reply.Model})
            Else
                BaseViewModel.DisplayErrorMessage("Get Pupil Details", reply.ErrorContext, True, Nothing)
            End If

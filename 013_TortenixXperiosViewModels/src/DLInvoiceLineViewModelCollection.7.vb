@@ -47,8 +47,26 @@ Partial Public Class DLInvoiceLineViewModelCollection
 
         For Each DLInvoiceLine In DLInvoiceLineModelList
 
-            ' The server applies the line's add, change or delete from its object state.
-            ServerReply = Await DLInvoiceLineProxy.UpdateDLInvoiceLineModelAsync(DLInvoiceLine)
+            If DLInvoiceLine.IsDeleteRequired Then
+
+                ServerReply = Await DLInvoiceLineProxy.DLInvoiceLineDeleteAsync(DLInvoiceLine)
+
+            Else
+
+                ' In Visual Basic a Date compared with Nothing is compared with its default
+                ' value, so a line without a creation date is inserted and any other line is
+                ' updated.
+                If DLInvoiceLine.CreationDate = Nothing Then
+
+                    ServerReply = Await DLInvoiceLineProxy.DLInvoiceLineInsertAsync(DLInvoiceLine)
+
+                Else
+
+                    ServerReply = Await DLInvoiceLineProxy.DLInvoiceLineUpdateAsync(DLInvoiceLine)
+
+                End If
+
+            End If
 
             ' Stops at the first failing reply; lines already sent earlier in this loop are
             ' not undone.
@@ -64,7 +82,7 @@ Partial Public Class DLInvoiceLineViewModelCollection
         ' which counts as success.
         If ServerReply Is Nothing Then
 
-            Return New Core.ServerReplyContext
+            Return ServerReplyContext.Successful
 
         Else
 
