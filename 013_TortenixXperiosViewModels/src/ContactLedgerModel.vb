@@ -16,6 +16,18 @@ Public Class ContactLedgerModel
     End Sub
 
     ''' <summary>
+    ''' The user whose ledger it is: its debtor (a user and their contact share one key), from the
+    ''' ledger's debtor, else from its entries; Guid.Empty for a ledger with neither.
+    ''' </summary>
+    Public ReadOnly Property UserID As Guid
+        Get
+            If Ledger.DebtorViewModel IsNot Nothing Then Return Ledger.DebtorViewModel.Debtor
+            Dim Entry = Ledger.VmList.FirstOrDefault
+            Return If(Entry Is Nothing, Guid.Empty, Entry.Debtor)
+        End Get
+    End Property
+
+    ''' <summary>
     ''' A payment into the account: the whole value is posted and allocated.
     ''' </summary>
     Public Sub CreditAccount(Posting As PostAccountsIntegrationModel)

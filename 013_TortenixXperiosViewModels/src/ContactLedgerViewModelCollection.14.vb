@@ -106,24 +106,16 @@ Partial Public Class ContactLedgerViewModelCollection
 
     End Function
 
-    ''' <summary>
-    ''' Queues the invoice link email (MessageContentTypeEnum.InvoiceLink) to the invoice's debtor as a contact
-    ''' activity; a debtor with no email address gets nothing.
-    ''' </summary>
     Public Async Function SendPrintInvoiceEmailAsync(ByVal DLInvoiceViewModel As DLInvoiceViewModel) As Task(Of ServerReplyContext)
+        Dim ServerReply As New ServerReplyContext
+        Dim ContactActivityProxy As New ContactActivityProxy
         With DLInvoiceViewModel
-            If .Debtor_DebtorLK Is Nothing OrElse .Debtor_DebtorLK.Email = "" Then Return New ServerReplyContext
-            Dim ReplyEmail As String = If(XperiosViewModel.CurrentConfiguration.FromEmail = "", XperiosViewModel.CurrentUserModel.ContactModel.Email, XperiosViewModel.CurrentConfiguration.FromEmail)
-            Dim PortalLink As String = WebPortal.WebPortalAddress(ProxyHelper.LiveOrTest, XperiosViewModel.CurrentCustomerModel.CustomerPrefix)
-            Dim SubstitutionValues = $"{.Debtor_DisplayName}|{.TransNo}|{PortalLink}|{XperiosViewModel.CurrentConfiguration.BusinessName}|{XperiosViewModel.CurrentConfiguration.EnquiryTelNo}|{ReplyEmail}"
-            Return Await ContactActivityViewModelCollection.AddContactActivityViewModelAsync(XperiosViewModel.CurrentUserModel.UserID, ReplyEmail, .Debtor_DebtorLK.Email,
-                                                                   "Invoice " & .TransNo & " from " & XperiosViewModel.CurrentConfiguration.BusinessName,
-                                                                   MessageContentTemplateModel.MessageContentTypeEnum.InvoiceLink,
-                                                                   .Debtor, Nothing, Nothing, SubstitutionValues,
-                                                                   XperiosEnums.TransTypeEnum.DebtorLedgerInvoice, .TransID, Nothing, Nothing)
-        End With
-    End Function
+            ServerReply = Await ContactActivityProxy.SendDueInvoiceEmailToUser(.Debtor, .Ledger)
 
+        End With
+
+        Return ServerReply
+    End Function
 
     Public Async Function SendPrintCreditEmailAsync(ByVal DLInvoiceViewModel As DLInvoiceViewModel) As Task(Of ServerReplyContext)
         Dim ServerReply As New ServerReplyContext

@@ -54,12 +54,34 @@ Public Partial Class DLReceiptViewModel
 
 
     ''' <summary>
-    ''' Before the first load the key comes from the lookup row the ledger list built this entry
-    ''' from.
+    ''' The server is told which record type to return by the runtime type name of the current
+    ''' model. On error the current model is kept and the reply is returned for the caller to
+    ''' inspect. On success the model is replaced by the server copy. Before the first load (no
+    ''' model held yet) the key comes from the lookup row the ledger list built this entry from.
     ''' </summary>
     Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-        Return Await GetItemAsync(Me.TransID, IncludeDependantsMask)
+        If ItemModelBase Is Nothing Then Return Await GetItemAsync(Me.TransID, IncludeDependantsMask)
+        Dim RequestContext As New ServerRequestContext(ItemModelBase, _IncludeDependents)
+
+        Dim ReplyContext = Await ViewModelProxyClient.GetServerItemAsync(ItemModelBase.GetType.Name,
+                                                                RequestContext)
+        If ReplyContext.ErrorFound Then
+            Return ReplyContext
+        End If
+
+        Me.ItemModelBase = ReplyContext.GetItem(Of DLReceiptModel)
+
+        Return ReplyContext
     End Function
+
+    ''' <summary>
+    ''' The dependants read with the receipt: its IncludeDependantsMask.
+    ''' </summary>
+    Private ReadOnly Property _IncludeDependents As Integer
+        Get
+            Return IncludeDependantsMask
+        End Get
+    End Property
 
     Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         Me.IncludeDependantsMask = IncludeDependantsMask

@@ -6,15 +6,6 @@ Partial Public Class DLRefundViewModel
     Public Overrides Async Function LoadAsync() As Task(Of ServerReplyContext)
         Return Await EnsureItemLoadedAsync()
     End Function
-    Public Overrides Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-        ' This only fetches when nothing is loaded yet. Otherwise it returns an empty reply
-        ' without reloading.
-        If ItemModel Is Nothing Then
-            Return Await GetItemAsync(0)
-        End If
-        'Already loaded
-        Return New ServerReplyContext
-    End Function
 
     Public Overrides Async Function GetItemAsync(ID As Integer, IncludeDependantsMask As Integer) As Task(Of ServerReplyContext)
         ' The mask is stored before anything else because LoadLinkedTablesAsync reads
@@ -69,44 +60,4 @@ Partial Public Class DLRefundViewModel
         Return rc
     End Function
 
-    Private Async Function SendRefundIssuedEmailAsync(TransID As Guid, RefundAmount As Decimal, Last4Digits As String) As Task(Of ServerReplyContext)
-        If ContactLedgerModel IsNot Nothing Then
-            'Create Email Context ViewModel
-            Dim EmailContext As New EmailContextViewModel
-            'Add New
-            EmailContext = Await Xperios.XperiosViewModel.ModalManagerViewModel.AddNew(EmailContext,)
-            ' If the email dialog is cancelled, nothing is sent and a plain reply is still
-            ' returned.
-            If EmailContext.ExitStatus <> ExitStatusEnum.Cancel Then
-                'Set Email recipient details from Ledger User if Known
-                Dim LedgerUserModel = Await XperiosViewModel.CoreManagerViewModel.GetUserModelAsync(ContactLedgerModel.UserID,, False)
-                ' If the ledger user is not found, the recipient fields keep whatever the dialog
-                ' left in them.
-                If LedgerUserModel IsNot Nothing Then
-                    With EmailContext
-                        .ToName = LedgerUserModel.FullName
-                        .ToEmailAddress = LedgerUserModel.EmailAddress
-                        .ToUserID = LedgerUserModel.UserID
-                    End With
-                End If
-                'Set the Email Context data
-                With EmailContext
-                    .EmailTemplateName = "RefundIssued"
-                    .FromContactTypes = XperiosType.EmailMonitorContactTypes.NoSend
-                    .AddDataObject("TransID", TransID)
-                    .AddDataObject("RefundAmount", RefundAmount)
-                    .AddDataObject("Last4Digits", Last4Digits)
-                    .AddDataObject("XperiosSettings", XperiosViewModel.CurrentProductSettingsModel)
-                End With
-                'Send the Email
-                Dim ewrc = Await XperiosViewModel.CoreManagerViewModel.SendEmailAsync(EmailContext)
-                If Not ewrc.Success Then
-                    ' A failed send is passed back to the caller unchanged.
-                    Return ewrc
-                End If
-            End If
-        End If
-        'Done
-        Return New ServerReplyContext
-    End Function
 End Class

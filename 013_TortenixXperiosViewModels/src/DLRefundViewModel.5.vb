@@ -70,7 +70,10 @@ Partial Public Class DLRefundViewModel
     Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
         ' This only fetches when nothing is loaded yet. Otherwise it returns an empty reply
         ' without reloading.
-        If ItemModel Is Nothing Then Return Await GetItemAsync()
+        If ItemModel Is Nothing Then
+            Return Await GetItemAsync(0)
+        End If
+        'Already loaded
         Return New ServerReplyContext
     End Function
 
@@ -112,27 +115,54 @@ Partial Public Class DLRefundViewModel
     ''' Nothing is recorded without a ledger or when the debtor holds no address.
     ''' </summary>
     Private Async Function SendRefundIssuedEmailAsync(TransID As Guid, RefundAmount As Decimal, Last4Digits As String) As Task(Of ServerReplyContext)
-        If ParentCollection Is Nothing Then Return New ServerReplyContext
-
-        Await EnsureDebtor_DebtorLKLoadedAsync()
-        Dim Email As String = Debtor_Email
-        If Email = "" Then Return New ServerReplyContext
-
-        Dim SalutationUsed As String = Debtor_DebtorLK.FirstName
-        If SalutationUsed.Length < 2 Then SalutationUsed = Debtor_DebtorLK.Title & " " & Debtor_DebtorLK.LastName
-
-        ' Sender order is the finance reply address for the debtor type, then FromEmail, then the
-        ' current user's own email.
-        Dim FromEmail As String = If(Debtor_Individual, XperiosViewModel.CurrentConfiguration.FinanceReplyEmailIndividual, XperiosViewModel.CurrentConfiguration.FinanceReplyEmailOrganisation)
-        If FromEmail = "" Then FromEmail = If(XperiosViewModel.CurrentConfiguration.FromEmail = "", XperiosViewModel.CurrentUserModel.ContactModel.Email, XperiosViewModel.CurrentConfiguration.FromEmail)
-
-        Dim PortalLink As String = WebPortal.WebPortalAddress(ProxyHelper.LiveOrTest, XperiosViewModel.CurrentCustomerModel.CustomerPrefix)
-        Dim Subject As String = "Refund issued by " & XperiosViewModel.CurrentConfiguration.BusinessName
-        Dim By As String = String.Format("{0}|{1:c}|{2}|{3}|{4}|{5}|{6}", SalutationUsed, RefundAmount, Last4Digits, PortalLink, XperiosViewModel.CurrentConfiguration.BusinessName, XperiosViewModel.CurrentConfiguration.ReplyEmail, XperiosViewModel.CurrentConfiguration.EnquiryTelNo)
-
-        ' A failed record is passed back to the caller unchanged.
-        Return Await ParentCollection.ContactActivityViewModelCollection.AddContactActivityViewModelAsync(XperiosViewModel.CurrentUserModel.UserID, FromEmail, Email, Subject, MessageContentTemplateModel.MessageContentTypeEnum.RefundSuccess, Debtor, Debtor, Nothing, By, CommunicationInfoModel.CommunicationLinkTypeEnum.RefundIssued, TransID, Nothing, Nothing)
+        If ContactLedgerModel IsNot Nothing Then
+            'Create Email Context ViewModel
+            Dim EmailContext As New EmailContextViewModel
+            'Add New
+            EmailContext = Await XperiosViewModel.ModalManagerViewModel.AddNew(EmailContext,)
+            ' If the email dialog is cancelled, nothing is sent and a plain reply is still
+            ' returned.
+            If EmailContext.ExitStatus <> ExitStatusEnum.Cancel Then
+                'Set Email recipient details from Ledger User if Known
+                Dim LedgerUserModel = Await XperiosViewModel.CoreManagerViewModel.GetUserModelAsync(ContactLedgerModel.UserID,, False)
+                ' If the ledger user is not found, the recipient fields keep whatever the dialog
+                ' left in them.
+                If LedgerUserModel IsNot Nothing Then
+                    With EmailContext
+                        .ToName = LedgerUserModel.FullName
+                        .ToEmailAddress = LedgerUserModel.EmailAddress
+                        .ToUserID = LedgerUserModel.UserID
+                    End With
+                End If
+                'Set the Email Context data
+                With EmailContext
+                    .EmailTemplateName = "RefundIssued"
+                    .FromContactTypes = XperiosType.EmailMonitorContactTypes.NoSend
+                    .AddDataObject("TransID", TransID)
+                    .AddDataObject("RefundAmount", RefundAmount)
+                    .AddDataObject("Last4Digits", Last4Digits)
+                    .AddDataObject("XperiosSettings", XperiosViewModel.CurrentProductSettingsModel)
+                End With
+                'Send the Email
+                Dim ewrc = Await XperiosViewModel.CoreManagerViewModel.SendEmailAsync(EmailContext)
+                If Not ewrc.Success Then
+                    ' A failed send is passed back to the caller unchanged.
+                    Return ewrc
+                End If
+            End If
+        End If
+        'Done
+        Return New ServerReplyContext
     End Function
+
+    ''' <summary>
+    ''' The posting steps of the ledger the refund stands in; Nothing for a refund in no ledger.
+    ''' </summary>
+    Public ReadOnly Property ContactLedgerModel As ContactLedgerModel
+        Get
+            Return ParentCollection?.ContactLedgerModel
+        End Get
+    End Property
 
 #End Region
 

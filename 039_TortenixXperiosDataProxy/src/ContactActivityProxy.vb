@@ -128,6 +128,14 @@ Public Class ContactActivityProxy
     Return Await ExecuteAsync("ContactActivity/SendCreditMemoToUser", qs)
   End Function
 
+  ''' <summary>
+  ''' Asks the server to e-mail the debtor the link to the ledger's due invoice (an invoice's TransID).
+  ''' </summary>
+  Public Async Function SendDueInvoiceEmailToUser(ByVal Debtor As Guid, ByVal Ledger As Guid) As Task(Of ServerReplyContext)
+    Dim qs As String = $"Debtor={Debtor}&Ledger={Ledger}"
+    Return Await ExecuteAsync("ContactActivity/SendDueInvoiceEmailToUser", qs)
+  End Function
+
   Public Async Function CreateEmailAsync(ByVal UserID As Guid,
                                     ByVal FromEmail As String,
                                     ByVal ToEmail As String,

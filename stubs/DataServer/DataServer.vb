@@ -153,6 +153,10 @@ Partial Public Class DataServer
                         Return LookupList(Db, "ContactActivityAttachment", "AttachmentName", Body)
                     Case "contactactivity/sendcreditmemotouser"
                         Return SendCreditMemo(Db, Query)
+                    Case "contactactivity/senddueinvoiceemailtouser"
+                        Return SendDueInvoice(Db, Query)
+                    Case "contactactivity/sendstandardmail"
+                        Return SendStandardMail(Db, Body)
                     Case "zendevioad/getuserbyid", "zendevioad/createuser"
                         Return ServeDirectory(Db, Action, Query, Body)
                     Case "service/savetuitionapplicantservice" : Return SaveTuitionApplicantService(Db, Body)
