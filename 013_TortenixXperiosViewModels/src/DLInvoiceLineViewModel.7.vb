@@ -994,28 +994,6 @@ Partial Public Class DLInvoiceLineViewModel
 
 
     ''' <summary>
-    ''' Ensures that a SubsidyTransLineID_DLInvoiceLineLK model is loaded.
-    ''' </summary>
-    Public Async Function EnsureSubsidyTransLineID_DLInvoiceLineLKLoadedAsync() As Task
-        ' Skips the server call when the cached lookup already matches the current
-        ' SubsidyTransLineID; on failure the cached lookup is left as it was.
-        If SubsidyTransLineID Is Nothing Then Return
-        If m_SubsidyTransLineID_DLInvoiceLineLK IsNot Nothing AndAlso
-            m_SubsidyTransLineID_DLInvoiceLineLK.ID = SubsidyTransLineID Then Return
-
-        Dim reply As ServerLKModelReplyContext(Of LKDLInvoiceLineModel) =
-                Await New DLInvoiceLineProxy(UseMaster, False).DLInvoiceLineLookupItemAsync(SubsidyTransLineID.Value)
-
-        If reply.Success = False Then
-            BaseViewModel.DisplayErrorMessage("Lookup DLInvoiceLine", reply.ErrorContext, Nothing)
-        Else
-            m_SubsidyTransLineID_DLInvoiceLineLK = New LKDLInvoiceLineViewModel With {.LKDLInvoiceLineModel = reply.Model}
-            Me.RaisePropertyChanged("SubsidyTransLineID_DLInvoiceLineLK")
-            Me.RaisePropertyChanged("SubsidyTransLineID_DisplayName")
-            LookupPopulated("SubsidyTransLineID_DLInvoiceLineLK")
-        End If
-    End Function
-    ''' <summary>
     ''' Field Column: SubsidyTransLineID 
     ''' [TransID]
     ''' </summary>
