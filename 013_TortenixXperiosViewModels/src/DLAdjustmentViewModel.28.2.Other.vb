@@ -80,20 +80,6 @@ Partial Public Class DLAdjustmentViewModel
 
 	End Function
 
-	''' <summary>
-	''' Performs additional processing after the DL_Adjustment has been updated.
-	''' </summary>
-	''' <returns>A Task(of ServerReplyContext) object.</returns>
-	Protected Overrides Async Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
-
-#Region " Perform additional processing "
-
-		' Any failure returned here stops the update before the ledger is synchronised.
-		Return Await Task.FromResult(New ServerReplyContext())
-
-#End Region
-
-	End Function
 	Protected Overrides Async Function PopulateLookupsAsync() As Task(Of Boolean)
 
 #Region " Base Lookups "

@@ -108,4 +108,20 @@ Public Partial Class DLAdjustmentViewModel
 
 
 
+	''' <summary>
+	''' Performs additional processing after the DL_Adjustment has been updated.
+	''' </summary>
+	''' <returns>A Task(of ServerReplyContext) object.</returns>
+	Public Overrides Async Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
+
+#Region " Perform additional processing "
+
+		' Any failure returned here stops the update before the ledger is synchronised.
+		Return Await Task.FromResult(New ServerReplyContext())
+
+#End Region
+
+	End Function
+
+
 End Class

@@ -386,7 +386,9 @@ Partial Public Class DLAdjustmentViewModel
                 Return m_Debtor_DebtorLK
             End If
             If m_Debtor_DebtorLK Is Nothing OrElse m_Debtor_DebtorLK.ID <> Debtor Then
-                Task.Run(AddressOf PopulateDebtor_DebtorLookupAsync)
+                Task.Run(Async Function()
+                             Await DebtorLoader.Load(Me.Debtor, Me.LoggedInDataProxy, AddressOf LoadDebtorLKAsync, AddressOf ClearDebtorLK)
+                         End Function)
             End If
 
             Return m_Debtor_DebtorLK

@@ -135,13 +135,14 @@ Partial Public Class DLReceiptViewModel
     ''' </summary>
     Public Overrides Async Function EnsureLedgerItemLoadedAsync() As Task(Of ServerReplyContext)
         If ItemModel Is Nothing Then
-            ' On success the fetched reply is discarded. A new ServerReplyContext is returned in
-            ' its place, the same value as when the item was already loaded. Callers therefore
-            ' cannot tell a fresh load from an existing one.
+            ' On success, or on any reply type other than UnSuccessful, the fetched reply is
+            ' discarded. A new ServerReplyContext is returned in its place, the same value as when
+            ' the item was already loaded. Callers therefore cannot tell a fresh load from an
+            ' existing one.
             Dim ReplyContext As ServerReplyContext = Await Me.GetItemAsync()
             'Get Item failed, Return Context.
-            If Not ReplyContext.Success Then
-                ' Only a failed reply is passed back unchanged, so the caller sees the
+            If ReplyContext.ReplyType = ServerReplyContext.ServerReplyTypeEnum.UnSuccessful Then
+                ' Only an UnSuccessful reply is passed back unchanged, so the caller sees the
                 ' server's own failure context.
                 Return ReplyContext 'Failed to get item, return original call
             End If

@@ -68,11 +68,6 @@ Partial Public Class DLReceiptViewModel
     End Function
 
 
-    Protected Overrides Async Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
-        Dim serverReplyContext = Await Task.FromResult(New ServerReplyContext)
-
-        Return serverReplyContext
-    End Function
 
     Protected Overrides Async Function PostDeleteSaveCoreAsync() As Task(Of ServerReplyContext)
         Dim serverReplyContext = Await Task.FromResult(New ServerReplyContext)

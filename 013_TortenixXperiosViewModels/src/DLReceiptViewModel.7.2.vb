@@ -29,4 +29,11 @@ Partial Public Class DLReceiptViewModel
 
 
 
+    Public Overrides Async Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
+        Dim serverReplyContext = Await Task.FromResult(New ServerReplyContext)
+
+        Return serverReplyContext
+    End Function
+
+
 End Class
