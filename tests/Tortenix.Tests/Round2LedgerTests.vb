@@ -1,0 +1,26 @@
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.ViewModels
+Imports Xunit
+
+' Issue 16, round 2: the ledger toolbar's Email Invoice Link back on its first-commit handler
+' (ContactLedgerViewModelCollection.SendPrintInvoiceEmailAsync over ContactActivityProxy's due
+' invoice mail), pressed on a debtor's contact card with RestoredLedgerTests' set-up.
+Partial Public Class LedgerAndSLATests
+
+    <Fact>
+    Public Async Function EmailInvoiceLinkKeyQueuesTheInvoiceLinkToTheDebtor() As Task
+        Dim Opened = Await OpenDebtorInvoiceAsync("Sam Lowe", DebtorViewModel.TabIndexEnum.TabInvoices)
+        Await ToolbarAsync(Opened.Card, "EmailInvoiceLink")
+
+        Using Proxy As New ContactActivityItemProxy
+            Dim Queued = Await Proxy.GetContactActivityItemModelListByLinkTypeLinkIDAsync(XperiosEnums.TransTypeEnum.DebtorLedgerInvoice, Opened.Invoice.TransID)
+            Assert.True(Queued.Success, Queued.ErrorContext?.Message)
+            Dim Mail = Assert.Single(Queued.ModelList)
+            Assert.Equal(Opened.Debtor.ContactID, Mail.ContactID)
+            Assert.Equal("payer@example.org", Mail.ToAddress)
+        End Using
+        Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
+    End Function
+
+End Class
