@@ -78,8 +78,9 @@ Partial Public Class DLInvoiceViewModel
 
     Public Async Function LoadItemIfRequiredAsync() As Task(Of ServerReplyContext)
         If Me.ItemModel Is Nothing Then
-            ' Fetches only when no model is held; otherwise returns an empty success reply.
-            Return Await Me.GetItemAsync(0)
+            ' Fetches only when no model is held (by the TransID of the lookup row the entry was built
+            ' from); otherwise returns an empty success reply.
+            Return Await Me.GetItemAsync(Me.TransID, 0)
         End If
 
         Return New ServerReplyContext
