@@ -7,9 +7,9 @@
 ' any other key is refused, and only the connection check is answered without one (before a
 ' database is picked). A model on a contact (customer, user) comes with its contact row, and
 ' {Model}DependantsMask brings its dependant lists (a user's rights). Replies are 014's envelopes,
-' written with Newtonsoft's default settings as BaseProxy reads them. V5's proxies (045) and the
-' directory's (057 ZendevioADProxy) are served from the same files in their own form
-' (DataServer.V5.vb).
+' written with Newtonsoft as BaseProxy reads them, a model with all its values (DataServer.Wire.vb).
+' V5's proxies (045) and the directory's (057 ZendevioADProxy) are served from the same files in
+' their own form (DataServer.V5.vb).
 Imports System.Globalization
 Imports System.IO
 Imports System.Net
@@ -98,7 +98,7 @@ Partial Public Class DataServer
             Failed.SetFatalError("Data server", ex, Context.Request.Url.PathAndQuery)
             Reply = Failed
         End Try
-        Dim Body = If(Reply Is Nothing, New Byte() {}, Encoding.UTF8.GetBytes(JsonConvert.SerializeObject(Reply)))
+        Dim Body = If(Reply Is Nothing, New Byte() {}, Encoding.UTF8.GetBytes(JsonConvert.SerializeObject(Reply, Wire)))
         Context.Response.StatusCode = Status
         Context.Response.ContentType = "application/json; charset=utf-8"
         Context.Response.ContentLength64 = Body.Length
@@ -173,9 +173,9 @@ Partial Public Class DataServer
                             Return New ServerModelReplyContext(Of IBaseModel) With {.Model = ReadModels(Db, Table, Query, "").FirstOrDefault()}
                         Case 3
                             Dim ListType = GetType(List(Of )).MakeGenericType(Table.ModelType)
-                            Return UpdateModels(Db, Table, CType(JsonConvert.DeserializeObject(Body, ListType), IEnumerable).Cast(Of IBaseModel))
+                            Return UpdateModels(Db, Table, CType(JsonConvert.DeserializeObject(Body, ListType, Wire), IEnumerable).Cast(Of IBaseModel))
                         Case 4
-                            Return UpdateModels(Db, Table, {CType(JsonConvert.DeserializeObject(Body, Table.ModelType), IBaseModel)})
+                            Return UpdateModels(Db, Table, {CType(JsonConvert.DeserializeObject(Body, Table.ModelType, Wire), IBaseModel)})
                     End Select
                 Next
             End Using

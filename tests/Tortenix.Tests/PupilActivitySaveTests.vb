@@ -1,0 +1,182 @@
+Imports System.IO
+Imports System.Runtime.Remoting.Messaging
+Imports System.Runtime.Remoting.Proxies
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.ViewModels
+Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
+Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
+Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
+Imports Xunit
+
+' The pupil activity saves (a tuition application, a hire, a group member, a study member) through
+' 013's view models and imports against the data server's stand-in (stubs/DataServer): each record
+' is stored with the columns its model takes from PupilActivityModel (ServiceType, Status, VATCode
+' ...), which 039's proxies send and read with System.Text.Json.
+<Collection("LocalDatabase")>
+Public Class PupilActivitySaveTests
+    Implements IDisposable
+
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-activitysave-" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly Server As StandInServer
+    Private ReadOnly RunBackgroundThreads As Boolean = Bootstrapper.RunBackgroundThreads
+    Private ReadOnly IsDesignMode As Boolean = Bootstrapper.IsDesignMode
+    Private ReadOnly Customer As New CustomerModel With {.CustomerID = Guid.NewGuid, .CustomerNo = 600000 + New Random().Next(1, 99999), .APIKey0 = Guid.NewGuid}
+    Private ReadOnly Platform As New TestPlatform
+    Private ReadOnly PupilID As Guid = Guid.NewGuid
+    Private ReadOnly ServiceTypeID As Guid = Guid.NewGuid
+    Private ReadOnly VATCodeID As Guid = Guid.NewGuid
+
+    Public Sub New()
+        Server = New StandInServer(Path.Combine(Folder, "server"))
+        Tortenix.Core.BaseProxy.InternetConnection = True
+        ProxyHelper.DataProxyAssembly = GetType(CreditReasonProxy).Assembly
+        Bootstrapper.IsDesignMode = False
+        Bootstrapper.Bind(Of IErrorLogProxy, ErrorLogProxy)()
+        Bootstrapper.RunBackgroundThreads = False
+        Bootstrapper.PlatformHelper = CType(Platform.GetTransparentProxy(), IPlatformHelper)
+        XperiosViewModel.DatabaseManagerViewModel = New DatabaseManagerViewModel
+        XperiosViewModel.ConsoleViewModel = New ConsoleViewModel
+        XperiosViewModel.CurrentConfiguration = New Configuration_SelectSummaryModel With {.StartAcademicYearMonth = 9, .EducationSystem = ConfigurationModel.EducationSystemEnum.English}
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        LocalDatabase.CloseConnections().Wait(10000)
+        Bootstrapper.RunBackgroundThreads = RunBackgroundThreads
+        Bootstrapper.IsDesignMode = IsDesignMode
+        Bootstrapper.PlatformHelper = Nothing
+        Server.Dispose()
+        Try
+            Directory.Delete(Folder, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The customer's database picked: its key the proxies send, the local database opened.
+    ''' </summary>
+    Private Async Function PickDatabaseAsync() As Task
+        Using Master As New CustomerProxy(True)
+            Dim Saved = Await Master.UpdateCustomerModelAsync(Customer)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        ProxyHelper.CustomerNo = Customer.CustomerNo
+        ProxyHelper.CustomerAPIKey = Customer.APIKey0.ToString.ToUpper
+        XperiosViewModel.CurrentCustomerModel = Customer
+        XperiosViewModel.CurrentUserModel = New UserModel With {.UserID = Guid.NewGuid, .LicenceAllocated = True, .ContactModel = New ContactModel With {.ContactID = Guid.NewGuid}, .UserRightModels = New List(Of UserRightModel)}
+        LocalDatabase.LocalDatabasePath = Path.Combine(Folder, "cache")
+        LocalDatabase.IsMobile = False
+        LocalDatabase.ForceResync = False
+        Dim Opened = Await LocalDatabase.OpenLocalDatabase(Customer.CustomerNo, False)
+        Assert.True(Opened.Success, Opened.ErrorContext?.Message)
+        LocalDatabase.IsNewDatabase = False
+    End Function
+
+    <Fact>
+    Public Async Function TuitionApplicationAddedOnAPupilsCardIsStoredWithItsServiceAndStatus() As Task
+        Await PickDatabaseAsync()
+        Dim Card As New ContactViewModel
+        Card.SetRootViewModel(Card)
+        Card.InitialiseViewModel()
+        Dim Activities = Card.PupilActivityViewModelCollection
+        Dim Application As New TuitionApplicantViewModel(Activities, True, New TuitionApplicantModel With {.PupilID = PupilID, .ServiceType = ServiceTypeID, .Status = "W", .StartDate = New Date(2025, 9, 8)})
+
+        Dim Saved = Await Activities.UpdateListAsync(DataEnums.ObjectStateActionEnum.SaveChanges)
+
+        Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        Using Proxy As New TuitionApplicantProxy
+            Dim Stored = (Await Proxy.GetTuitionApplicantModelAsync(Application.TuitionApplicant)).Model
+            Assert.Equal(ServiceTypeID, Stored.ServiceType)
+            Assert.Equal("W", Stored.Status)
+            Assert.Equal(PupilID, Stored.PupilID)
+            Assert.Equal(New Date?(New Date(2025, 9, 8)), Stored.StartDate)
+        End Using
+        Assert.Empty(Platform.Errors)
+    End Function
+
+    <Fact>
+    Public Async Function HireIsStoredThroughItsCard() As Task
+        Await PickDatabaseAsync()
+        Dim Card As New ContactViewModel
+        Card.SetRootViewModel(Card)
+        Card.InitialiseViewModel()
+        Dim Hire As New HireViewModel(New HireViewModelCollection(Card, Card), True, New HireModel With {.PupilID = PupilID, .ServiceType = ServiceTypeID, .Status = "A", .VATCode = VATCodeID, .ResourceGroup = Guid.NewGuid, .Quantity = 1})
+
+        Dim Saved = Await Hire.SaveDataAsync()
+
+        Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        Using Proxy As New HireProxy
+            Dim Stored = Assert.Single((Await Proxy.GetHireModelListByPupilIDAsync(PupilID)).ModelList)
+            Assert.Equal(Hire.ItemModel.HireID, Stored.HireID)
+            Assert.Equal(ServiceTypeID, Stored.ServiceType)
+            Assert.Equal(New Guid?(VATCodeID), Stored.VATCode)
+            Assert.Equal("A", Stored.Status)
+        End Using
+    End Function
+
+    <Fact>
+    Public Async Function GroupImportCommitsAMemberWithItsStatusAndVAT() As Task
+        Await PickDatabaseAsync()
+        Dim Import As New DataImportViewModel With {.VatCode = VATCodeID, .GroupServiceType = ServiceTypeID,
+            .AcademicYearViewModel = New AcademicYearViewModel With {.ItemModel = New AcademicYearModel With {.AcademicYear = Guid.NewGuid}}}
+        Dim Row As New GroupWB With {.GroupID = Guid.NewGuid, .PupilID = PupilID, .ParentID = Guid.NewGuid, .FromDate = New Date(2025, 9, 1), .Part = "Violin 1"}
+        Dim Errors As New List(Of String)
+
+        Assert.True(Await Row.CommitAsync(Import, AddressOf Errors.Add), String.Join(" | ", Errors))
+
+        Using Proxy As New GroupMemberProxy
+            Dim Stored = Assert.Single((Await Proxy.GetGroupMemberModelListByPupilIDAsync(PupilID)).ModelList)
+            Assert.Equal(New Guid?(Row.GroupID), Stored.GroupID)
+            Assert.Equal(New Guid?(VATCodeID), Stored.VATCode)
+            Assert.Equal("A", Stored.Status)
+        End Using
+    End Function
+
+    <Fact>
+    Public Async Function StudyImportCommitsItsMembersWithTheirStatusAndVAT() As Task
+        Await PickDatabaseAsync()
+        Dim Member As New ImportStudyMember With {.StudyMemberID = Guid.NewGuid, .StudyID = Guid.NewGuid, .PupilID = PupilID, .DebtorID = Guid.NewGuid, .InvoiceTransID = Guid.NewGuid}
+        Dim Import As New DataImportViewModel With {.VatCode = VATCodeID}
+        Import.LinkModels = New Dictionary(Of String, List(Of IImportLinkedList)) From {{"StudyMember", New List(Of IImportLinkedList) From {Member}}}
+        Dim Errors As New List(Of String)
+
+        Assert.True(Await New StudyWB().CommitDependencyRecordsAsync(Import, Sub(Total, Done, Name)
+                                                                              End Sub, AddressOf Errors.Add), String.Join(" | ", Errors))
+
+        Using Proxy As New StudyMemberProxy
+            Dim Stored = Assert.Single((Await Proxy.GetStudyMemberModelListByPupilIDAsync(PupilID)).ModelList)
+            Assert.Equal(Member.StudyID, Stored.Study)
+            Assert.Equal(New Guid?(VATCodeID), Stored.VATCode)
+            Assert.Equal(New Guid?(Member.DebtorID), Stored.Debtor)
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' The platform's UI calls (030's PlatformHelper in the program): error messages are kept, plain
+    ''' messages pass; any other call throws NotSupportedException.
+    ''' </summary>
+    Private Class TestPlatform
+        Inherits RealProxy
+
+        Public ReadOnly Errors As New Concurrent.ConcurrentQueue(Of String)
+
+        Public Sub New()
+            MyBase.New(GetType(IPlatformHelper))
+        End Sub
+
+        Public Overrides Function Invoke(Message As IMessage) As IMessage
+            Dim Method = CType(Message, IMethodCallMessage)
+            Select Case Method.MethodName
+                Case NameOf(IPlatformHelper.DisplayErrorMessage)
+                    Errors.Enqueue(Method.Args(0) & ": " & If(TryCast(Method.Args(1), IErrorContext)?.Message, If(TryCast(Method.Args(1), Exception)?.Message, Method.Args(1))))
+                Case NameOf(IPlatformHelper.DisplayMessage)
+                Case Else
+                    Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
+            End Select
+            Return New ReturnMessage(Nothing, Nothing, 0, Method.LogicalCallContext, Method)
+        End Function
+    End Class
+
+End Class
