@@ -116,7 +116,7 @@ Partial Public Class AddPupilManagerViewModel
             End Set
         End Property
 
-        Private m_SchoolClass As String
+        Private m_SchoolClass As String = ""
         Public Property SchoolYear As Integer
             Get
                 Return m_SchoolYear
@@ -140,7 +140,7 @@ Partial Public Class AddPupilManagerViewModel
             End Set
         End Property
 
-        Private m_ParentEmail As String
+        Private m_ParentEmail As String = ""
 
         Public ReadOnly Property AvailableSchoolYearsLK As Dictionary(Of Integer, String)
             Get

@@ -156,6 +156,7 @@ Partial Public Class DataServer
                     Case "zendevioad/getuserbyid", "zendevioad/createuser"
                         Return ServeDirectory(Db, Action, Query, Body)
                     Case "service/savetuitionapplicantservice" : Return SaveTuitionApplicantService(Db, Body)
+                    Case "contact/mergematchingcontacts" : Return MergeMatchingContacts(Db, Guid.Parse(Query("PrimaryContactID")))
                 End Select
 
                 For RouteNo = 0 To Routes.Length - 1

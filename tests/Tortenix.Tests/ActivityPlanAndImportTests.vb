@@ -17,8 +17,9 @@ Imports Xunit
 ' sets it (as ViewModelDataTests does): a school's card and its schedule
 ' (ActivityPlanViewModelCollection), where a plan is added and committed through the schedule's own
 ' command keys, and pupils are added to a diarised plan through its Add Pupil dialog (whose list a
-' pupil sheet import fills). The sheet itself is read by 030's SpreadsheetImportViewModel, whose
-' base class holds a WPF control field, so it does not load under Mono.
+' pupil sheet import fills) and stored with the card's save. The sheet itself is read by 030's
+' SpreadsheetImportViewModel, whose base class holds a WPF control field, so it does not load under
+' Mono.
 <Collection("LocalDatabase")>
 Public Class ActivityPlanAndImportTests
     Implements IDisposable
@@ -42,6 +43,7 @@ Public Class ActivityPlanAndImportTests
         Bootstrapper.Bind(Of IErrorLogProxy, ErrorLogProxy)()
         Bootstrapper.RunBackgroundThreads = False
         Bootstrapper.PlatformHelper = CType(Platform.GetTransparentProxy(), IPlatformHelper)
+        Bootstrapper.Bind(Of IViewLoader)(CType(New TestViews().GetTransparentProxy(), IViewLoader))
         ' The UI thread's context (WPF's dispatcher in the program) that the view models post to.
         Bootstrapper.UIThread_Context = New SynchronizationContext
         XperiosViewModel.DatabaseManagerViewModel = New DatabaseManagerViewModel
@@ -292,13 +294,11 @@ Public Class ActivityPlanAndImportTests
         Await Shown.ActivityPlanYearViewModelCollection.SetCurrentListItemAsync(Current)
         Assert.True((Await Current.LoadDiaryAsync()).Success)
 
-        ' The plan's Add Pupil dialog, as ActivityPlanViewModel.AddPupilAsync sets it up, with two
-        ' pupils added through its own command; its save adds them to the plan.
-        Dim Dialog As New AddPupilManagerViewModel(Card, "Add Pupil")
-        Dialog.InitialiseViewModel()
-        Await Dialog.InitialiseDataloadAsync()
-        Dialog.ActivityPlanDsc = Shown.ActivityPlanDsc
-        Dialog.ActivityPlanYearViewModel = Current
+        ' The schedule's Add Pupil command opens the plan's dialog in the card's fly-in panel; two
+        ' pupils are added through the dialog's own command, and its save adds them to the plan.
+        Assert.True((Await Within("AddPupil", Schedule.ProcessCommandAsync("AddPupil"))).CommandProcessed)
+        Dim Dialog = Assert.IsType(Of AddPupilManagerViewModel)(Card.DisplayContainerViewModel.FlyinPanel.ViewModel)
+        Assert.Same(Current, Dialog.ActivityPlanYearViewModel)
         For Each Name In {"Ava Stone", "Ben Cole"}
             Assert.True((Await Dialog.ProcessCommandAsync("AddPupil")).CommandProcessed)
             Dim Pupil = Dialog.AddPupilList.Last()
@@ -306,9 +306,10 @@ Public Class ActivityPlanAndImportTests
             Pupil.LastName = Name.Split(" "c)(1)
             Pupil.LessonType = "G"
         Next
-        Dialog.SavePupils()
+        Assert.True((Await Dialog.ProcessCommandAsync("SaveRecord")).CommandProcessed)
 
         Assert.True(Platform.Messages.IsEmpty, String.Join(" | ", Platform.Messages))
+        Assert.False(Card.DisplayContainerViewModel.FlyinPanelShow)
         Assert.True(Card.Modified)
         Dim Applicants = Shown.PupilActivityViewModelCollection.VmList.OfType(Of TuitionApplicantViewModel).ToList()
         Assert.Equal({"Ava", "Ben"}, Applicants.Select(Function(x) x.FirstName).OrderBy(Function(x) x).ToArray())
@@ -325,6 +326,25 @@ Public Class ActivityPlanAndImportTests
                                 Assert.Equal(Applicant.FirstName, x.LKDiaryViewModel.LKDiaryModel.FirstName)
                                 Assert.Equal(Applicant.TuitionApplicant, x.LKDiaryViewModel.LKDiaryModel.TuitionApplicant)
                             End Sub)
+        Next
+
+        ' The card's save stores the pupils' places and their entries, at the plan's venue.
+        Dim Saved = Await Within("Save", Card.SaveDataAsync())
+        Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        Assert.True(Platform.Messages.IsEmpty, String.Join(" | ", Platform.Messages))
+        For Each Applicant In Applicants
+            Using Proxy As New TuitionApplicantProxy
+                Dim Stored = Await Proxy.GetTuitionApplicantModelAsync(Applicant.TuitionApplicant)
+                Assert.True(Stored.Success, Stored.ErrorContext?.Message)
+                Assert.Equal(ServiceTypeID, Stored.Model.ServiceType)
+                Assert.Equal(Plan.ActivityPlan, Stored.Model.ActivityPlan)
+            End Using
+            Using Proxy As New DiaryProxy
+                Dim Stored = Await Proxy.GetDiaryModelListByTuitionApplicantAsync(Applicant.TuitionApplicant)
+                Assert.True(Stored.Success, Stored.ErrorContext?.Message)
+                Assert.Equal(Sessions.Select(Function(x) x.StartDateTime).ToArray(), Stored.ModelList.OrderBy(Function(x) x.SessionNo).Select(Function(x) x.StartDateTime).ToArray())
+                Assert.All(Stored.ModelList, Sub(x) Assert.Equal(School.ContactName, x.Location))
+            End Using
         Next
     End Function
 
@@ -354,6 +374,24 @@ Public Class ActivityPlanAndImportTests
                 Case Else
                     Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
             End Select
+            Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' The views (030's ViewLoader in the program): a dialog's view is a stand-in; the loader's
+    ''' other calls do nothing.
+    ''' </summary>
+    Private Class TestViews
+        Inherits RealProxy
+
+        Public Sub New()
+            MyBase.New(GetType(IViewLoader))
+        End Sub
+
+        Public Overrides Function Invoke(Message As IMessage) As IMessage
+            Dim Method = CType(Message, IMethodCallMessage)
+            Dim Result As Object = If(Method.MethodName = NameOf(IViewLoader.GetDialogView), New TestView, Nothing)
             Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
         End Function
     End Class
