@@ -8,6 +8,9 @@ Imports Tortenix.DataObject.Models
 ''' The V4 user field editor (006 frmUserFieldEdit) under Windows Forms: adding a list item opens
 ''' the new item's text for typing, and applying the changes carries the typed text to the field.
 ''' </summary>
+' Mono's Windows Forms lays out text through libgdiplus and Pango, which are not safe on two
+' threads at once: the forms are tested one at a time, in the V4 form tests' collection.
+<Collection("V4 data services")>
 Public Class BuildAndSqlTests
 
     <Fact>
