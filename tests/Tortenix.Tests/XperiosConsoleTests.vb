@@ -127,20 +127,28 @@ Public Class XperiosConsoleTests
     End Function
 
     ''' <summary>
-    ''' Presses a heading and then its entry, as the menu's buttons do, and waits for the entry's
-    ''' list to hold Rows rows.
+    ''' Presses a heading and then its entry, as the menu's buttons do, and waits until the entry's
+    ''' list, which loads in the background, has selected its first row and loaded that row's card
+    ''' (it announces its filtered rows last); the list then holds Rows rows.
     ''' </summary>
     Private Async Function OpenFromMenuAsync(Of T As LKBaseViewModelCollection)(Console As ConsoleViewModel, Heading As String, Entry As String, Rows As Integer) As Task(Of T)
         Dim Press = CType(Console.MenuBarButtonCommand, Action(Of Object))
+        Dim Loaded As New TaskCompletionSource(Of T)
+        ' The list's view is set after the list and before its load starts.
+        Dim Shown As ComponentModel.PropertyChangedEventHandler =
+            Sub(Sender, e)
+                Dim Opened = TryCast(Console.DisplayContainerViewModel.LKViewModelCollection, T)
+                If e.PropertyName = NameOf(Console.LKDisplayView) AndAlso Opened IsNot Nothing Then AddHandler Opened.PropertyChanged, Sub(s, a) If a.PropertyName = "VMFilteredLK" Then Loaded.TrySetResult(Opened)
+            End Sub
+        AddHandler Console.PropertyChanged, Shown
         Press(Heading)
         Press(Entry)
-        Dim Deadline = Date.Now.AddSeconds(30)
-        Do
-            Dim Lookup As Object = TryCast(Console.DisplayContainerViewModel.LKViewModelCollection, T)
-            If Lookup IsNot Nothing AndAlso Lookup.VMLK IsNot Nothing AndAlso Lookup.VMLK.Count = Rows Then Return CType(Lookup, T)
-            Assert.True(Date.Now < Deadline, $"{Entry}'s list did not load: " & String.Join("; ", Platform.Errors))
-            Await Task.Delay(50)
-        Loop
+        Dim Finished = Await Task.WhenAny(Loaded.Task, Task.Delay(TimeSpan.FromSeconds(30)))
+        RemoveHandler Console.PropertyChanged, Shown
+        Assert.True(Finished Is Loaded.Task, $"{Entry}'s list did not load: " & String.Join("; ", Platform.Errors))
+        Dim Lookup As Object = Loaded.Task.Result
+        Assert.Equal(Rows, CInt(Lookup.VMLK.Count))
+        Return Loaded.Task.Result
     End Function
 
     ''' <summary>
