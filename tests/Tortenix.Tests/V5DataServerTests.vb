@@ -186,7 +186,8 @@ Public Class V5DataServerTests
         Assert.Equal("Strings", Row.DepartmentDsc)
 
         List.CurrentLKModel = Row
-        Await WaitUntilAsync(Function() TryCast(Container.RecordCardViewModel, DepartmentViewModel)?.DepartmentDsc = "Strings", "the department card")
+        ' The card shows the list row's description before its own record has loaded (in the background).
+        Await WaitUntilAsync(Function() TryCast(Container.RecordCardViewModel, DepartmentViewModel)?.ItemModel?.DepartmentDsc = "Strings", "the department card")
         Dim Card = CType(Container.RecordCardViewModel, DepartmentViewModel)
         Card.DepartmentDsc = "Strings and Brass"
         Card.MenuBarButtonCommand.Execute("SaveRecord")
