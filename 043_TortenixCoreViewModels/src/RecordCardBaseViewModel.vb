@@ -962,7 +962,8 @@ Partial Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBase
             Case DeleteOptionEnum.OKToArchive
                 ItemModel.Archive = True
             Case Else
-                Return New ServerReplyContext With {.Success = False}
+                ' Refused, or the failed check already shown: a reply with nothing to report, as ContactViewModel's.
+                Return New ServerReplyContext With {.ResultInformation = DeleteOptionEnum.RejectDelete}
         End Select
         Return Await SaveDataAsync()
     End Function

@@ -14,7 +14,8 @@ Imports Xunit
 ' started as winSplash does, the first sync fills the new cache and builds the menu, and then the
 ' console's own menu command opens a card, whose list, row choice and toolbar commands (the card's
 ' own MenuBarButtonCommand) work through the program's view models and proxies. The views are
-' stand-ins that only take their data context (WPF does not run here); questions are answered Yes.
+' stand-ins that only take their data context (WPF does not run here); questions are answered Yes
+' unless a step answers No.
 <Collection("LocalDatabase")>
 Public Class XperiosConsoleTests
     Implements IDisposable
@@ -205,6 +206,12 @@ Public Class XperiosConsoleTests
         ' Delete the row shown (the saved new one, which the list made current).
         Card = CType(Console.DisplayContainerViewModel.RecordCardViewModel, CreditReasonViewModel)
         Assert.Equal("Snow closure", Card.CreditReasonDsc)
+        ' Answering No to the delete question stores nothing and shows no error.
+        Platform.AnswerNo = True
+        Await ToolbarAsync(Card, "DeleteRecord")
+        Platform.AnswerNo = False
+        Assert.Equal({"Lesson cancelled by school", "Snow closure", "Teacher absent"}, Await StoredReasonsAsync())
+        Assert.Empty(Platform.Errors)
         Await ToolbarAsync(Card, "DeleteRecord")
         Assert.Equal({"Lesson cancelled by school", "Teacher absent"}, Await StoredReasonsAsync())
         Assert.Equal({"Lesson cancelled by school", "Teacher absent"}, Lookup.VMLK.Select(Function(x) x.CreditReasonDsc).OrderBy(Function(x) x).ToArray())
@@ -245,12 +252,13 @@ Public Class XperiosConsoleTests
 
     ''' <summary>
     ''' The platform's UI calls (030's PlatformHelper in the program): the data folder is the test's
-    ''' cache folder, error messages are kept, and every question is answered Yes.
+    ''' cache folder, error messages are kept, and every question is answered Yes (or No, while AnswerNo).
     ''' </summary>
     Private Class TestPlatform
         Inherits RealProxy
 
         Public DataFolder As String
+        Public AnswerNo As Boolean
         Public ReadOnly Errors As New List(Of String)
 
         Public Sub New()
@@ -269,7 +277,7 @@ Public Class XperiosConsoleTests
                     End SyncLock
                 Case NameOf(IPlatformHelper.DisplayMessage)
                 Case NameOf(IPlatformHelper.Question)
-                    Result = If(Method.ArgCount = 2, CObj(True), CObj(1))
+                    Result = If(Method.ArgCount = 2, CObj(Not AnswerNo), CObj(1))
                 Case NameOf(IPlatformHelper.QuestionAsync)
                     Result = If(Method.ArgCount = 2, CObj(Task.FromResult(True)), CObj(Task.FromResult(1)))
                 Case Else
