@@ -77,7 +77,7 @@ Partial Public Class ActivityPlanViewModel
 		dialogvm.InitialiseViewModel()
 
 		Await dialogvm.InitialiseDataloadAsync()
-		dialogvm.IconPath = RootViewModel.ToolBarItems.Where(Function(x) x.ToolBarItemKey = "addnew").FirstOrDefault.ButtonPath 'to make it the correct icon for dialog, hacky but works
+		dialogvm.IconPath = RootViewModel.ToolBarItems.Where(Function(x) x.ToolBarItemKey = "AddPupil").FirstOrDefault.ButtonPath 'to make it the correct icon for dialog, hacky but works
 		dialogvm.ActivityPlanDsc = ActivityPlanDsc
 		dialogvm.ActivityPlanYearViewModel = ActivityPlanYearViewModelCollection.CurrentListViewModel
 		Dim DiscView As Object = CType(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).GetDialogView("ucAddPupilManager", dialogvm)

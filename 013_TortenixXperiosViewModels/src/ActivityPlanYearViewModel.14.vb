@@ -80,31 +80,114 @@ Partial Public Class ActivityPlanYearViewModel
     End Function
 
     ''' <summary>
-    ''' Applies an amended entry to the entries of this plan year that follow it, when
-    ''' ApplyChangeToAllFollowing is set: they move by the same shift from OrgStartDateTime
-    ''' (only when EditDayAndTime) and take its duration and room. Make-up entries keep their own
-    ''' dates. The changes are saved with the plan.
+    ''' Rebuilds diaries from the amended entry's projected start up to the year's end date.
+    ''' Activity, venue and venue sub non-working time are gathered first, then persisted
+    ''' diaries are purged before any new ones are made.
     ''' </summary>
     Public Async Function DiariseEntryChangedAsync(AmendedDiaryViewModel As DiaryViewModel, EditDayAndTime As Boolean, Optional TeacherList As Dictionary(Of Guid, TeacherInfo) = Nothing) As Threading.Tasks.Task(Of ServerReplyContext)
-        Dim ReplyContext = Await LoadDiaryAsync()
-        If ReplyContext.Success = False OrElse ActivityPlanViewModelCollection.ApplyChangeToAllFollowing = False Then Return ReplyContext
 
-        Dim Shift As TimeSpan = TimeSpan.Zero
-        If EditDayAndTime AndAlso AmendedDiaryViewModel.StartDateTime IsNot Nothing AndAlso AmendedDiaryViewModel.OrgStartDateTime IsNot Nothing Then
-            Shift = AmendedDiaryViewModel.StartDateTime.Value - AmendedDiaryViewModel.OrgStartDateTime.Value
-        End If
+        'we have the diary view model
+        'discover what property got changed and then redraw the diaries
+        'from this point onward
+        'THIS IMPORTANT
+        With AmendedDiaryViewModel
 
-        For Each FollowingDiaryViewModel In (From x In ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList
-                                             Where x.ActivityPlanYear = Me.ActivityPlanYear AndAlso x.MakeUp = False AndAlso x IsNot AmendedDiaryViewModel AndAlso
-                                                   x.SessionNo >= AmendedDiaryViewModel.SessionNo).ToList
-            Await FollowingDiaryViewModel.EnsureItemLoadedAsync()
-            If FollowingDiaryViewModel.StartDateTime IsNot Nothing Then FollowingDiaryViewModel.StartDateTime = FollowingDiaryViewModel.StartDateTime.Value + Shift
-            FollowingDiaryViewModel.Duration = AmendedDiaryViewModel.Duration
-            FollowingDiaryViewModel.VenueRoom = AmendedDiaryViewModel.VenueRoom
-        Next
+            'in this instance we need to rebuild the activity..
+            'we have a number of venue schedules amongst other things
+            If Not ActivityPlanViewModel.VenueActivityPlanScheduleGuid Is Nothing AndAlso Not Me.DefaultVenueControlsSchedule = True Then
 
-        RefreshDiaryTermSummaryViewModelList()
-        Return New ServerReplyContext
+                'rebuild the schedules template list
+                ScheduleTemplateModelList = Nothing
+
+                ' Same condition as the venue rebuild for existing activities: only when the
+                ' plan has a venue schedule and the venue does not control the default.
+                GetVenueScheduleTemplateViewModels()
+
+
+            End If
+
+            'see if we need to adopt a group based schedule
+            'pass in the object & the default schedule zerod event argument list
+            Dim PupilDiaryTransitionConstraints As List(Of TransitionConstraint) = ActivityPlanViewModelCollection.GroupedDiaryViewModelCollection.GetConstraintsForPupilInGroupsAssociatedToActivityGroups(AmendedDiaryViewModel.Pupil?.PupilInfo.PupilActivityID, ActivityPlanViewModel.ActivityPlan, ActivityPlanYear, False)
+
+            'there are none so delcare as empty
+            If PupilDiaryTransitionConstraints Is Nothing Then PupilDiaryTransitionConstraints = New List(Of TransitionConstraint)
+
+
+            'UPDATED VENUE TIMES ARE HYPOTHETICAL ONLY FOR THE CRITERIA THAT DRIVES WHICH NWT IS USED
+            'FOR ANY SUBSEQUENT DIARY'S IN FUTURE WEEKS
+            'THEY ARE NOT APPLIED TO NWT IN THE PAST
+            Dim ActivityNonWorkingTimeList As List(Of NonWorkingTimeModel) = ActivityPlanViewModelCollection.NonWorkingTimeViewModelCollection.GetYearNonWorkingTimeList(Me, ActivityDiaryViewModel.ProjStart)
+
+            ' Venue non-working time is selected by the weekday of the amended entry's
+            ' projected start, not by its date.
+            Dim VenueNonWorkingTimeList As List(Of NonWorkingTimeModel)
+
+            'bounds need to be defined for this
+            VenueNonWorkingTimeList = _
+                ActivityPlanViewModelCollection.NonWorkingTimeViewModelCollection.GetVenueNonWorkingTimeListForDay(ActivityPlanViewModel.VenueID, AmendedDiaryViewModel.ProjStart.DayOfWeek)
+
+
+            'the venue also cans have sub entries e.g. fixtures
+            Dim VenueSubNonWorkingTimeList As List(Of NonWorkingTimeModel)
+
+            'bounds need to be defined for this
+            VenueSubNonWorkingTimeList = _
+                ActivityPlanViewModelCollection.NonWorkingTimeViewModelCollection.GetVenueSubNonWorkingTimeListForDay(ActivityPlanViewModel.VenueID, AmendedDiaryViewModel.ProjStart.DayOfWeek)
+
+
+            'We also need to load in the teacher NWT
+            'may need to be refactored to try and fit into the activity level scope
+            LoadTeacherNonWorkingTimeModelList(ActivityPlanYear) ' Conditional Call to check list is populated and call in need of update is made internally
+
+
+            'before we update create new diaries
+            'make sure to get rid of the old ones
+            'First up we need to clear out currently persisted diaries based on the diary end datetime
+            'this stops duplication the follows here..
+            Dim ReplyContext As ServerReplyContext = Await PurgeDiaryItemsAsync()
+
+            ' If the purge fails, nothing after it runs, so no new diaries are created on top
+            ' of entries that were not removed.
+            If ReplyContext.Success = False Then
+
+                Return ReplyContext
+
+            End If
+
+
+            'we need to clear out the schedule cache before we go and reload/recache it
+            ResetScheduleCache()
+
+
+            'stops the projected times getting carried over when you create a 2nd diary on creation of a new activity #2745
+            SetProjectedDiaryCache(Pupil)
+
+            'load the schedule into the cache....
+            'this will also default all the parts up we can generate the new diaries
+            Await GetPupilScheduleAppliesAfterYearStartAsync(Pupil, If(Schedule?.PreferAlternateTimeTable, False))
+
+            'VERY IMPORTANT... make sure you update all aspects of the diary & get the pupil ready.. Note: Pupil remains open through the session
+            'make sure we use that object to blend / merge the existing time table
+            'the tod hours update will notify the window, which will segway into update the proj times on recurrence.. hence we need the 'CACHE object to resync every time we loop.
+            'so first things first... flush the cache object
+            'and repopuldate
+            ResetScheduleCache()
+
+            'UPDATE THE ACTIVITY SCHEDULE CACHE WITH THE CURRENT DIARY OBJECTS SCHEDULE... 
+            'WITHOUT THIS THERE CAN BE PROBLEMS LOADING RAW STATE
+            'IN CERTAIN IRRECONCILABLE CIRCUMSTANCES... TD CREATION AFTER CHANGING THE START TIME ON A STARTDATE WITH XLUDSTART APPLIED(DAY BEFORE TERM START)
+            ActivityPlanViewModelCollection.ActivityInstanceScheduleLookupList.StoreActivityInstanceSchedule(AmendedDiaryViewModel.Pupil?.EntityGuid, AmendedDiaryViewModel.ItemModel.ActivityPlanYear, AmendedDiaryViewModel.ItemModel.DiaryID, AmendedDiaryViewModel.ScheduleViewModel?.ScheduleDisplayPropertiesWrapper)
+
+            'get the activity diaries base object
+            GetActivityDiaries()
+
+            'now recreate each one of the entries from the changeover date
+            Return Await RecreateDiaryEntries(False, AmendedDiaryViewModel.ProjStart, True, ActivityNonWorkingTimeList.ToArray, VenueNonWorkingTimeList.ToArray, EndBoundDateTime:=ActivityPlanViewModel.EndDate, VenueSubNonWorkingTimeDateList:=VenueSubNonWorkingTimeList.ToArray)
+
+        End With
+
+
     End Function
 
     ''' <summary>

@@ -12,58 +12,81 @@ Partial Public Class DiaryViewModel
 #Region "OriginalDiaryID/DiaryLK"
 
     ''' <summary>
-    ''' Reads the lookup of the original entry. With no original entry nothing is read; on an
-    ''' unsuccessful reply the previous lookup is kept and no error is shown.
+    ''' The list is fetched at most once while the loaded flag is set. On a null or unsuccessful
+    ''' reply nothing is loaded and no error is shown.
     ''' </summary>
     Public Async Function EnsureOriginalDiaryID_DiaryLKLoadedAsync() As Task
-        If OriginalDiaryID Is Nothing Then Exit Function
-        Dim Response = Await (New DiaryProxy).DiaryLookupItemAsync(OriginalDiaryID.Value)
-        If Response.Success = True Then OriginalDiaryID_DiaryLK = New LKDiaryViewModel With {.LKDiaryModel = Response.Model}
+        If (Not OriginalDiaryID_DiaryLKLoaded) Then
+            ' Filtered by the original entry's start time and session number, not the current
+            ' ones.
+            Dim svrLK As ServerLKModelReplyContext(Of LKDiaryModel) = Await DiaryViewModel.GetOriginalDiaryLKAsync(OriginalDiaryStartDateTime, OriginalDiarySessionNo, ActivityPlanType, Me.TuitionApplicant)
+            If (svrLK IsNot Nothing) AndAlso (svrLK.Success) Then
+                Call DiaryViewModel.LKOriginalDiaryIDLoad(Me, CType(svrLK.ItemCollection, SortedList(Of String, LKDiaryModel)), MOSParaMode.Create)
+            End If
+        End If
     End Function
 
 #End Region
 #Region "EventDelegateID/EventDelegateLK"
 
     Public Async Function EnsureEventDelegate_EventDelegateLKLoadedAsync() As Task
-        If EventDelegate Is Nothing Then Exit Function
-        Dim Response = Await (New EventDelegateProxy).EventDelegateLookupItemAsync(EventDelegate.Value)
-        If Response.Success = True Then EventDelegate_EventDelegateLK = New LKEventDelegateViewModel With {.LKEventDelegateModel = Response.Model}
+        If (Not EventDelegate_EventDelegateLKLoaded) Then
+            ' Uses the current start time, session number and owner, so moving the entry changes
+            ' which delegates qualify.
+            Dim svrLK As ServerLKModelReplyContext(Of LKEventDelegateModel) = Await DiaryViewModel.GetEventDelegateLKAsync(StartDateTime, SessionNo, ActivityPlanType, Owner)
+            If (svrLK IsNot Nothing) AndAlso (svrLK.Success) Then
+                Call DiaryViewModel.LKEventDelegateIDLoad(Me, CType(svrLK.ItemCollection, SortedList(Of String, LKEventDelegateModel)), MOSParaMode.Create)
+            End If
+        End If
     End Function
 
 #End Region
 #Region "GroupMemberID/GroupMemberLK"
 
     Public Async Function EnsureGroupMemberID_GroupMemberLKLoadedAsync() As Task
-        If GroupMemberID Is Nothing Then Exit Function
-        Dim Response = Await (New GroupMemberProxy).GroupMemberLookupItemAsync(GroupMemberID.Value)
-        If Response.Success = True Then GroupMemberID_GroupMemberLK = New LKGroupMemberViewModel With {.LKGroupMemberModel = Response.Model}
+        If (Not GroupMemberID_GroupMemberLKLoaded) Then
+            ' The group member list depends on the pupil activity and plan type.
+            Dim svrLK As ServerLKModelReplyContext(Of LKGroupMemberModel) = Await DiaryViewModel.GetGroupMemberLKAsync(TuitionApplicant, ActivityPlanType)
+            If (svrLK IsNot Nothing) AndAlso (svrLK.Success) Then
+                Call DiaryViewModel.LKGroupMemberIDLoad(Me, CType(svrLK.ItemCollection, SortedList(Of String, LKGroupMemberModel)), MOSParaMode.Create)
+            End If
+        End If
     End Function
 
 #End Region
 #Region "SchoolID/SchoolLK"
 
     Public Async Function EnsureSchoolID_SchoolLKLoadedAsync() As Task
-        If SchoolID Is Nothing Then Exit Function
-        Dim Response = Await (New SchoolProxy).SchoolLookupItemAsync(SchoolID.Value)
-        If Response.Success = True Then SchoolID_SchoolLK = New LKSchoolViewModel With {.LKSchoolModel = Response.Model}
+        If (Not SchoolID_SchoolLKLoaded) Then
+            Dim svrLK As ServerLKModelReplyContext(Of LKSchoolModel) = Await DiaryViewModel.GetSchoolLKAsync()
+            If (svrLK IsNot Nothing) AndAlso (svrLK.Success) Then
+                Call DiaryViewModel.LKSchoolIDLoad(Me, CType(svrLK.ItemCollection, SortedList(Of String, LKSchoolModel)), MOSParaMode.Create)
+            End If
+        End If
     End Function
 
 #End Region
 #Region "TuitionApplicant/TuitionApplicantLK"
 
     Public Async Function EnsureTuitionApplicant_TuitionApplicantLKLoadedAsync() As Task
-        If TuitionApplicant Is Nothing Then Exit Function
-        Dim Response = Await (New TuitionApplicantProxy).TuitionApplicantLookupItemAsync(TuitionApplicant.Value)
-        If Response.Success = True Then TuitionApplicant_TuitionApplicantLK = New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = Response.Model}
+        If (Not TuitionApplicant_TuitionApplicantLKLoaded) Then
+            Dim svrLK As ServerLKModelReplyContext(Of LKTuitionApplicantModel) = Await DiaryViewModel.GetTuitionApplicantLKAsync()
+            If (svrLK IsNot Nothing) AndAlso (svrLK.Success) Then
+                Call DiaryViewModel.LKTuitionApplicantLoad(Me, CType(svrLK.ItemCollection, SortedList(Of String, LKTuitionApplicantModel)), MOSParaMode.Create)
+            End If
+        End If
     End Function
 
 #End Region
 #Region "VenueRoom/VenueRoomLK"
 
     Public Async Function EnsureVenueRoom_VenueRoomLKLoadedAsync() As Task
-        If VenueRoom Is Nothing Then Exit Function
-        Dim Response = Await (New VenueRoomProxy).VenueRoomLookupItemAsync(VenueRoom.Value)
-        If Response.Success = True Then VenueRoom_VenueRoomLK = New LKVenueRoomViewModel With {.LKVenueRoomModel = Response.Model}
+        If (Not VenueRoom_VenueRoomLKLoaded) Then
+            Dim svrLK As ServerLKModelReplyContext(Of LKVenueRoomModel) = Await DiaryViewModel.GetVenueRoomLKAsync()
+            If (svrLK IsNot Nothing) AndAlso (svrLK.Success) Then
+                Call DiaryViewModel.LKVenueRoomLoad(Me, CType(svrLK.ItemCollection, SortedList(Of String, LKVenueRoomModel)), MOSParaMode.Create)
+            End If
+        End If
     End Function
 
 #End Region

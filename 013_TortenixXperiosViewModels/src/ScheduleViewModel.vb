@@ -5,6 +5,16 @@ Imports Tortenix.Xperios.Models
 Public Class ScheduleViewModel
 
     ''' <summary>
+    ''' What the schedule shows of the diary entry it is for (DiaryViewModel.ScheduleViewModel).
+    ''' </summary>
+    Public Property ScheduleDisplayPropertiesWrapper As ScheduleDisplayProperties
+
+    ''' <summary>
+    ''' Set where the schedule's sessions follow the alternate timetable rather than the usual one.
+    ''' </summary>
+    Public Property PreferAlternateTimeTable As Boolean
+
+    ''' <summary>
     ''' Loads only while the shared list is empty, so a later call returns a new reply without
     ''' reloading anything. On a failed lookup nothing has been added yet, so the next call
     ''' tries again.
