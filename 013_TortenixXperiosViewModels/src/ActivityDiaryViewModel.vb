@@ -103,3 +103,11 @@ Public Class ActivityInstanceScheduleLookupList
     End Function
 
 End Class
+
+''' <summary>
+''' What an activity plan year's diary is being worked on for (ActivityPlanYearViewModel.DiaryInfo):
+''' a pupil, or Nothing for the activity's own sessions.
+''' </summary>
+Public Class DiaryInfo
+    Public Property Pupil As SchedulePupil
+End Class

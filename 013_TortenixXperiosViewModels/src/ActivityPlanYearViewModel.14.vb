@@ -191,28 +191,121 @@ Partial Public Class ActivityPlanYearViewModel
     End Function
 
     ''' <summary>
-    ''' Sets each term's cost to the sum of the costs of this plan year's sessions within that
-    ''' term's dates, counting the same entries as the term summary (the venue's, or the
-    ''' organisation's when the plan has no venue; make-up entries left out).
+    ''' Recalculates rate charges for the pupil's diary instance through the proxy. All charge
+    ''' types are switched on and every duration total starts at zero before the call.
     ''' </summary>
     Public Async Function RecalculateCostAsync() As Threading.Tasks.Task(Of ServerReplyContext)
-        Dim ReplyContext = Await LoadDiaryAsync()
-        If ReplyContext.Success = False Then Return ReplyContext
 
-        Dim SessionList = (From x In ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList
-                           Where x.ActivityPlanYear = Me.ActivityPlanYear AndAlso x.MakeUp = False AndAlso x.StartDateTime IsNot Nothing AndAlso
-                                 If(ActivityPlanViewModel.VenueID Is Nothing, x.ContactCategory = 32, x.Owner = ActivityPlanViewModel.VenueID)).ToList
-        Dim TermCost = Function(Term As LKAcademicYearTermViewModel) If(Term Is Nothing, 0D,
-                           SessionList.Where(Function(x) x.StartDateTime.Value.Date >= Term.FromDate.Date AndAlso x.StartDateTime.Value.Date <= Term.ToDate.Date).Sum(Function(x) x.Cost))
 
-        Term1Cost = TermCost(LKAcademicYearTerm1ViewModel)
-        Term2Cost = TermCost(LKAcademicYearTerm2ViewModel)
-        Term3Cost = TermCost(LKAcademicYearTerm3ViewModel)
-        Term4Cost = TermCost(LKAcademicYearTerm4ViewModel)
-        Term5Cost = TermCost(LKAcademicYearTerm5ViewModel)
-        Term6Cost = TermCost(LKAcademicYearTerm6ViewModel)
-        RaisePropertyChanged("TotalCost")
+        ' The proxy is disposed on every exit from this block, including the early return on
+        ' failure.
+        Using ACProxy As New ActivityRateChargeProxy
+
+            'only recalculate if we have a venue
+
+            Dim CalcOverheadCharge As Boolean = True
+
+            Dim CalcExtraCharge As Boolean = True
+
+            Dim CalcFreeTimeCharge As Boolean = True
+
+            Dim CalcSLACharge As Boolean = True
+
+            Dim CalcInsetAndTravel As Boolean = True
+
+
+            ' These totals start at zero and go to the proxy together with the flags above.
+            Dim PupilSlaTotal As Decimal = 0
+
+            Dim TotalMinutesClocked As Decimal = 0
+
+            Dim FreeTimeDuration As Decimal = 0
+
+
+            Dim LearningHours As Decimal = 0
+
+            Dim SelfDirectedHours As Decimal = 0
+
+            Dim TotalPupilHours As Decimal = 0
+
+            Dim TotalSessionHours As Decimal = 0
+
+            Dim InsetDuration As Decimal = 0
+
+            Dim TravelDuration As Decimal = 0
+
+
+            'get activity sessions which have zero for pupil time rate charge -if so these can be marked as JIF sessions
+            For Each DiaryViewModel As DiaryViewModel In PupilDiaryViewModelDictionary(DiaryInfo.Pupil)?.DiaryViewModelList
+
+                ' Entries without a view model or diary model are skipped rather than given a
+                ' rate charge.
+                If DiaryViewModel?.ItemModel Is Nothing Then Continue For
+
+                ' A diary with no rate charge takes the default standard charge and is flagged
+                ' so the change is sent at its next sync.
+                If DiaryViewModel.ItemModel.ActivityRateChargeGuid Is Nothing Then
+
+                    'if we update all the guids to assume a standard template we dont need to worry about this if JIF charging is 0
+                    DiaryViewModel.ItemModel.ActivityRateChargeGuid = ActivityRateChargeViewModelCollection.DefaultStandardActivityRateChargeViewModel.ID
+
+                    'Flag it as required an update....
+                    'Next time it syncs it will push itself up to date
+                    DiaryViewModel.ItemModel.ModelUpdateRequired = True
+
+
+                End If
+
+            Next
+
+            'under scope #5902 we need to default the pupil charge rate
+            'we should reset the JIF SLA to 0
+            ActivityRateChargeSetModel.PaySLARateCharge = 0
+
+            'Now reset the activity rate charges on the model for this diary instance for the pupil and calculate VAT
+            Dim ReplyContext As ServerLKModelListReplyContext(Of LKActivityRateChargeModel) = _
+                Await ACProxy.UpdateDiaryInstanceActivityRateChargeModelListAsync(CalcExtraCharge, CalcOverheadCharge, CalcFreeTimeCharge, CalcSLACharge, CalcInsetAndTravel, PupilSlaTotal, TotalMinutesClocked, FreeTimeDuration, PupilDiaryViewModelDictionary(DiaryInfo.Pupil).DiaryModelList(), VatCalculatedAtRate, VatRateCharge, CurrencySymbol, ActivityPlanYear, ActivityRateChargeSetModel, LearningHours, SelfDirectedHours, TotalPupilHours, TotalSessionHours, InsetDuration, TravelDuration)
+
+
+            ' On failure the proxy's reply is returned unchanged. The default rate charge
+            ' guids and the zeroed SLA rate set above stay in place, but no rate charge
+            ' properties or stats are refreshed.
+            If ReplyContext.Success = False Then
+
+                Return ReplyContext
+
+            Else
+
+                'if we have a success then we need to accept the values returned in the context
+                'ensure the time array is populated
+                'we have the created diary entries DateModelList
+                'we now need to convert those entries from diary entries into dates
+                PopulateActivityRateChargeProperties(BuildDateModelListFromDiaryEntries(ActivityDiaryViewModel.DiaryModelList.FirstOrDefault))
+
+
+                'and flush out the teacher changes to the new costs
+                For Each DiaryTeacherViewModel As DiaryTeacherViewModel In ActivityPlanViewModelCollection.DiaryViewModelCollection.GetDiaryTeacherViewModelListForActivity(ActivityPlan)
+
+
+                    ' Each teacher's stats are recalculated against the new costs before the
+                    ' activity diary's own stats.
+                    DiaryTeacherViewModel.CalculateStats()
+
+
+                Next
+
+
+                ActivityDiaryViewModel.CalculateStats()
+
+
+            End If
+
+        End Using
+
+        'went okay
         Return New ServerReplyContext
+
+
     End Function
 
 

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 ' schedule's diary (ActivityPlanViewModelCollection.DiaryViewModelCollection).
 Partial Public Class ActivityPlanYearViewModel
 
-    Private m_ActivityDiaryViewModel As ActivityDiaryViewModel
     Private ReadOnly m_ProjectedDiaryCache As New Dictionary(Of Guid, Date)
 
     ''' <summary>
@@ -48,20 +47,19 @@ Partial Public Class ActivityPlanYearViewModel
     End Function
 
     ''' <summary>
-    ''' The activity's own sessions of this plan year: its venue's entries, or the organisation's
-    ''' where the plan has no venue (GetActivityDiaries builds it again).
+    ''' The activity's own sessions of this plan year as the diary holds them now: its venue's
+    ''' entries, or the organisation's where the plan has no venue.
     ''' </summary>
     Public ReadOnly Property ActivityDiaryViewModel As ActivityDiaryViewModel
         Get
-            If m_ActivityDiaryViewModel Is Nothing Then GetActivityDiaries()
-            Return m_ActivityDiaryViewModel
+            Return GetActivityDiaries()
         End Get
     End Property
 
-    Public Sub GetActivityDiaries()
+    Public Function GetActivityDiaries() As ActivityDiaryViewModel
         Dim VenueID = ActivityPlanViewModel.VenueID
-        m_ActivityDiaryViewModel = New ActivityDiaryViewModel(Me, YearDiaryViewModels.Where(Function(x) If(VenueID Is Nothing, Nullable.Equals(x.ContactCategory, 32), Nullable.Equals(CType(x.Owner, Guid?), VenueID))).ToList)
-    End Sub
+        Return New ActivityDiaryViewModel(Me, YearDiaryViewModels.Where(Function(x) If(VenueID Is Nothing, Nullable.Equals(x.ContactCategory, 32), Nullable.Equals(CType(x.Owner, Guid?), VenueID))).ToList)
+    End Function
 
     ''' <summary>
     ''' A pupil's entries of this plan year (their tuition place's); the activity's own sessions
@@ -79,7 +77,6 @@ Partial Public Class ActivityPlanYearViewModel
     ''' from them when it is Nothing.
     ''' </summary>
     Public Function GetVenueScheduleTemplateViewModels() As List(Of DiaryViewModel)
-        GetActivityDiaries()
         If ScheduleTemplateModelList Is Nothing Then ScheduleTemplateModelList = ActivityDiaryViewModel.DiaryModelList
         Return ActivityDiaryViewModel.DiaryViewModelList
     End Function
@@ -183,5 +180,67 @@ Partial Public Class ActivityPlanYearViewModel
         RefreshDiaryTermSummaryViewModelList()
         Return New ServerReplyContext
     End Function
+
+#Region "RecalculateCostAsync"
+
+    ''' <summary>
+    ''' What the plan year's diary is being worked on for: the pupil of the entry picked on the
+    ''' schedule (Nothing for the activity's own sessions).
+    ''' </summary>
+    Public ReadOnly Property DiaryInfo As DiaryInfo
+        Get
+            Return New DiaryInfo With {.Pupil = Pupil}
+        End Get
+    End Property
+
+    Public ReadOnly Property ActivityRateChargeSetModel As New ActivityRateChargeSetModel
+
+    ''' <summary>
+    ''' Whether VAT is charged (the plan has a VAT code), its rate and the currency shown.
+    ''' </summary>
+    Public ReadOnly Property VatCalculatedAtRate As Boolean
+        Get
+            Return ActivityPlanViewModel.VATCode_VATCodeLK IsNot Nothing
+        End Get
+    End Property
+
+    Public ReadOnly Property VatRateCharge As Decimal
+        Get
+            Return ActivityPlanViewModel.VATCode_VATRate
+        End Get
+    End Property
+
+    Public ReadOnly Property CurrencySymbol As String
+        Get
+            Return Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencySymbol
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The activity's sessions from FirstEntry's session on (none for no entry), in session order.
+    ''' </summary>
+    Public Function BuildDateModelListFromDiaryEntries(FirstEntry As DiaryModel) As List(Of DiaryModel)
+        If FirstEntry Is Nothing Then Return New List(Of DiaryModel)
+        Return ActivityDiaryViewModel.DiaryModelList.Where(Function(x) x.SessionNo >= FirstEntry.SessionNo).ToList
+    End Function
+
+    ''' <summary>
+    ''' Sets each term's cost to the sum of the costs of the sessions within that term's dates;
+    ''' only once the plan year's diary is read, so no cost is set from an unread diary.
+    ''' </summary>
+    Public Sub PopulateActivityRateChargeProperties(DateModelList As List(Of DiaryModel))
+        If Not DiaryItemsLoaded Then Return
+        Dim TermCost = Function(Term As LKAcademicYearTermViewModel) If(Term Is Nothing, 0D,
+                           DateModelList.Where(Function(x) x.StartDateTime IsNot Nothing AndAlso x.StartDateTime.Value.Date >= Term.FromDate.Date AndAlso x.StartDateTime.Value.Date <= Term.ToDate.Date).Sum(Function(x) x.Cost))
+        Term1Cost = TermCost(LKAcademicYearTerm1ViewModel)
+        Term2Cost = TermCost(LKAcademicYearTerm2ViewModel)
+        Term3Cost = TermCost(LKAcademicYearTerm3ViewModel)
+        Term4Cost = TermCost(LKAcademicYearTerm4ViewModel)
+        Term5Cost = TermCost(LKAcademicYearTerm5ViewModel)
+        Term6Cost = TermCost(LKAcademicYearTerm6ViewModel)
+        RaisePropertyChanged("TotalCost")
+    End Sub
+
+#End Region
 
 End Class

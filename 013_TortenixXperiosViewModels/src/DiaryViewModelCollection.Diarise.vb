@@ -13,4 +13,14 @@ Partial Public Class DiaryViewModelCollection
                 Select New TransitionConstraint With {.FromDateTime = x.StartDateTime.Value, .ToDateTime = x.StartDateTime.Value.AddMinutes(x.Duration)}).ToList
     End Function
 
+    ''' <summary>
+    ''' The teacher rows of the schedule's edit panel while it shows an entry of that activity
+    ''' plan; none otherwise.
+    ''' </summary>
+    Public Function GetDiaryTeacherViewModelListForActivity(ActivityPlan As Guid) As List(Of DiaryTeacherViewModel)
+        Dim EditDiaryInfoViewModel = TryCast(RootViewModel, IActivityServiceViewModel)?.ActivityPlanViewModelCollection?.EditDiaryInfoViewModel
+        If EditDiaryInfoViewModel?.SelectedActivity Is Nothing OrElse EditDiaryInfoViewModel.SelectedActivity.ActivityPlan <> ActivityPlan Then Return New List(Of DiaryTeacherViewModel)
+        Return EditDiaryInfoViewModel.DiaryTeacherList.ToList
+    End Function
+
 End Class
