@@ -20,7 +20,7 @@ Imports Xunit
 ' pupil sheet import fills). The sheet itself is read by 030's SpreadsheetImportViewModel, whose
 ' base class holds a WPF control field, so it does not load under Mono.
 <Collection("LocalDatabase")>
-Public Class ActivityPlanAndImportTests
+Partial Public Class ActivityPlanAndImportTests
     Implements IDisposable
 
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-plan-" & Guid.NewGuid.ToString("N"))
@@ -351,6 +351,8 @@ Public Class ActivityPlanAndImportTests
                     Messages.Enqueue(Method.Args(0) & ": " & CStr(Method.Args(1)))
                 Case NameOf(IPlatformHelper.Question)
                     Result = If(Method.ArgCount = 2, CObj(True), CObj(1))
+                Case NameOf(IPlatformHelper.InvokeUI)
+                    CType(Method.Args(0), Action).Invoke()
                 Case Else
                     Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
             End Select
