@@ -30,6 +30,14 @@ Public Class CommandReplyContext
     End Sub
 
     ''' <summary>
+    ''' The reply to a command passed as its parameter (a list's CommandParameterModel): a success
+    ''' reply, processed when a parameter is given.
+    ''' </summary>
+    Sub New(ByVal Param As Object)
+        Me.New(Param IsNot Nothing)
+    End Sub
+
+    ''' <summary>
     ''' Failure reply. CommandProcessed is forced to True, so a failed command still counts as
     ''' processed.
     ''' </summary>

@@ -12,6 +12,11 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
     Implements IDragAndDropCollectionViewModel
 
     ''' <summary>
+    ''' The command a list's CommandParameterModel carries to reload the list.
+    ''' </summary>
+    Public Const RefreshCommand As String = "Refresh"
+
+    ''' <summary>
     ''' Event that gets fired when item is selected or unselected.
     ''' </summary>
     ''' <param name="sender"></param>
