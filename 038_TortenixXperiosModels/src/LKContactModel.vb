@@ -13,6 +13,10 @@ Public Class LKContactModel
     ''' </summary>
     <DataMember()> Public Property ContactID As Guid
     <DataMember()> Public Property ContactName As String
+    ''' <summary>
+    ''' The contact's part in the record that lists it (CORE_CONTACTTYPEENUM), where a list gives one.
+    ''' </summary>
+    <System.Text.Json.Serialization.JsonIgnore()> Public Property ContactTypeID As Integer
     <DataMember()> Public Property Individual As Boolean
     <DataMember()> Public Property Title As String
     <DataMember()> Public Property FirstName As String

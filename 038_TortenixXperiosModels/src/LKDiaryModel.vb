@@ -224,4 +224,12 @@ Public Class LKDiaryModel
     End Set
   End Property
 
+  ''' <summary>
+  ''' The contacts of the entry with their part in it (ContactTypeID, CORE_CONTACTTYPEENUM), as a
+  ''' plan year's diary summary lists them (DiaryProxy.DiarySummaryLKListByActivityPlanYearIDAsync);
+  ''' no column of the row.
+  ''' </summary>
+  <JsonIgnore()>
+  Public Property LKContactList As New List(Of LKContactModel)
+
 End Class

@@ -8,5 +8,6 @@ Public Class TeacherSummaryModel
     Public Property FirstName As String Implements ITeacherSummary.FirstName
     Public Property LastName As String Implements ITeacherSummary.LastName
     Public Property WorkEmail As String Implements ITeacherSummary.WorkEmail
+    Public Property EntityID As Guid Implements ITeacherSummary.EntityID
 
 End Class
