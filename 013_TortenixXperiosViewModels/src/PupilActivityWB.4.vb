@@ -97,8 +97,8 @@ Partial Public Class PupilActivityWB
             End If
         End If
 
-        ' An empty filter returns every service type. The first one with category 1 is the centre
-        ' service type (category 3 below is the school's), cached on Parent like the genders.
+        ' An empty filter returns every service type. The first one in the Activity category
+        ' that allows centres is kept, and the result is cached on Parent like the genders.
         If Parent.CentreDirectServiceType = Guid.Empty Then
             Dim ServiceTypeDP = New ServiceTypeProxy
             Dim ServiceTypesRR = Await ServiceTypeDP.ServiceTypeLookupAsync("")
@@ -106,7 +106,7 @@ Partial Public Class PupilActivityWB
                 ErrorAction("Cross Ref failed " + ServiceTypesRR.ErrorContext.Message)
                 Return False
             Else
-                Dim ServiceTypeMod = ServiceTypesRR.ModelList.Where(Function(s) s.ServiceTypeCategory = 1).FirstOrDefault
+                Dim ServiceTypeMod = ServiceTypesRR.ModelList.Where(Function(s) s.ContactCategory = ContactCategories.Activity AndAlso s.AllowForCentre).FirstOrDefault
                 If ServiceTypeMod IsNot Nothing Then
                     Parent.CentreDirectServiceType = ServiceTypeMod.ServiceType
                 Else
@@ -126,7 +126,7 @@ Partial Public Class PupilActivityWB
                     ErrorAction("Cross Ref failed " + ServiceTypesRR.ErrorContext.Message)
                     Return False
                 Else
-                    Dim ServiceTypeMod = ServiceTypesRR.ModelList.Where(Function(s) s.ServiceTypeCategory = 3).FirstOrDefault
+                    Dim ServiceTypeMod = ServiceTypesRR.ModelList.Where(Function(s) s.ContactCategory = ContactCategories.Activity AndAlso s.AllowForSchool).FirstOrDefault
                     If ServiceTypeMod IsNot Nothing Then
                         Parent.SchoolDirectServiceType = ServiceTypeMod.ServiceType
                     Else

@@ -130,4 +130,35 @@ Public Class LKServiceTypeModel
             Return Me.ServiceType
         End Get
     End Property
+
+    ''' <summary>
+    ''' What the service type is offered as: a resource for the resource hire categories, else an
+    ''' activity. Derived from ServiceTypeCategory, like AllowForCentre and AllowForSchool (the direct
+    ''' tuition given at centres and at schools); no columns of the row.
+    ''' </summary>
+    <System.Text.Json.Serialization.JsonIgnore()>
+    Public ReadOnly Property ContactCategory As ContactCategories
+        Get
+            Select Case CType(ServiceTypeCategory, ServiceTypeModel.ServiceTypeCategoryEnum)
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.PupilResourceHire, ServiceTypeModel.ServiceTypeCategoryEnum.OrganisationResourceHire
+                    Return ContactCategories.Resource
+                Case Else
+                    Return ContactCategories.Activity
+            End Select
+        End Get
+    End Property
+
+    <System.Text.Json.Serialization.JsonIgnore()>
+    Public ReadOnly Property AllowForCentre As Boolean
+        Get
+            Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.CentreDirectTuition
+        End Get
+    End Property
+
+    <System.Text.Json.Serialization.JsonIgnore()>
+    Public ReadOnly Property AllowForSchool As Boolean
+        Get
+            Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.SchoolDirectTuition
+        End Get
+    End Property
 End Class
