@@ -199,6 +199,15 @@ Partial Public MustInherit Class PupilActivityViewModel
     Return Reply
   End Function
 
+  ''' <summary>
+  ''' The activity's record read when none is held yet (GetItemAsync); a record already held is
+  ''' kept. The kinds that do more on their first load override this and call it as their base.
+  ''' </summary>
+  Public Overridable Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+    If ItemModelBase IsNot Nothing Then Return New ServerReplyContext
+    Return Await GetItemAsync()
+  End Function
+
 
   Public MustOverride ReadOnly Property ActivityDsc As String Implements IPupilActivityViewModel.ActivityDsc
 

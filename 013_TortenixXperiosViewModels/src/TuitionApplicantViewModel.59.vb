@@ -7,10 +7,10 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Partial Public Class TuitionApplicantViewModel
 
 
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+    Public Overrides Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
         If Me.ItemModel Is Nothing Then
             ' Details not loaded
-            Dim pSRC As ServerReplyContext = Await Me.GetItemAsync()
+            Dim pSRC As ServerReplyContext = Await MyBase.EnsureItemLoadedAsync()
             If pSRC.Success Then
                 ' The parent's lookups are loaded only on the first successful load of the
                 ' details.

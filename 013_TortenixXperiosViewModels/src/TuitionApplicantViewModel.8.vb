@@ -468,7 +468,14 @@ Partial Public Class TuitionApplicantViewModel
     ''' read.
     ''' </summary>
     Public Async Function EnsureActivityPlan_ActivityPlanLKLoadedAsync() As Task
-        Await Me.GetActivityPlan_ActivityPlanLKAsync()
+        ' The string arguments name the properties passed beside them and must be kept in step
+        ' with them by hand when renaming.
+        Await TortenixSingleRecordVMBase.EnsureLKVMRecordExistsAsync("ActivityPlan_ActivityPlanLK" _
+                                                 , ActivityPlan_ActivityPlanLK _
+                                                 , "ActivityPlan_ActivityPlanLK_ActivityPlan" _
+                                                 , ActivityPlan_ActivityPlanLK_ActivityPlan _
+                                                 , "ActivityPlan_ActivityPlanLK_ActivityPlan"
+                                                 )
 
     End Function
 
