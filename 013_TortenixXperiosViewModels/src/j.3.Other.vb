@@ -127,86 +127,6 @@ Partial Public Class PupilActivityViewModelCollection
 
     End Function
 
-    ''' <summary>
-    ''' Sends to the billing address with no debtor check. An empty billing address sends
-    ''' nothing.
-    ''' </summary>
-    Public Async Function PublishHireAcceptanceEmailAsync(HireViewModel As HireViewModel) As Task
-        'see if an email address is held and if so
-        Dim Email As String = HireViewModel.BillingEmail
-        Dim MessageGuid As Guid
-
-        'In this case send HireViewModel to the correct pupil and resource and then the debtor depending on their availability
-
-        If Not Email = "" Then
-
-            Dim HireSendOfferReplyContext = Await SendOfferEmailAsync(HireViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, HireViewModel.ServiceType_ServiceTypeLK.FromEmail, "", HireViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, HireViewModel.FirstName, "", HireViewModel.Narrative, "", "", "", "", 140038, MessageContentTemplateModel.MessageContentTypeEnum.SendScheduledEmail, False, HireViewModel.ServiceType, HireViewModel.PupilID, HireViewModel.ActivityID, HireViewModel.ServiceType, Nothing)
-
-        End If
-
-    End Function
-
-
-    Public Async Function PublishHireRequestAcceptanceEmailAsync(HireViewModel As HireViewModel) As Task
-        'see if an email address is held and if so
-        Dim Email As String
-        Dim MessageGuid As Guid
-        Dim SalutationUsed As String
-
-        If Not HireViewModel.Debtor Is Nothing Then
-
-            ' When Debtor is set, DebtorViewModel and its lookup must already be loaded,
-            ' because they are read without a check.
-            Email = HireViewModel.DebtorViewModel.LKDebtorViewModel.Email
-            SalutationUsed = HireViewModel.DebtorViewModel.LKDebtorViewModel.FirstName
-
-            If SalutationUsed.Length < 2 Then SalutationUsed = HireViewModel.DebtorViewModel.LKDebtorViewModel.Title & " " & HireViewModel.DebtorViewModel.LKDebtorViewModel.LastName
-
-        End If
-
-
-        ' If Debtor is Nothing, Email is never assigned and compares equal to "", so no email
-        ' is sent.
-        If Not Email = "" Then
-
-            Dim HireSendOfferReplyContext = Await SendOfferEmailAsync(HireViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, HireViewModel.ServiceType_ServiceTypeLK.FromEmail, "", HireViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, SalutationUsed, "", HireViewModel.Narrative, "", "", "", "", 140009, MessageContentTemplateModel.MessageContentTypeEnum.SendOfferEmail, False, HireViewModel.ServiceType, HireViewModel.PupilID, HireViewModel.ActivityID, HireViewModel.ServiceType, Nothing)
-
-        End If
-
-    End Function
-
-    ''' <summary>
-    ''' Sends an assignment notice to the billing contact, only when Debtor is set.
-    ''' </summary>
-    Public Async Function PublishAssignmentEmailAsync(HireViewModel As HireViewModel) As Task
-        'see if an email address is held and if so
-        Dim Email As String
-        Dim MessageGuid As Guid
-        Dim SalutationUsed As String
-
-        If Not HireViewModel.Debtor Is Nothing Then
-
-            Email = HireViewModel.BillingEmail
-            SalutationUsed = HireViewModel.BillingFirstName
-
-            ' The fallback takes the title from the debtor lookup but the surname from the
-            ' billing details.
-            If SalutationUsed.Length < 2 Then SalutationUsed = HireViewModel.DebtorViewModel.LKDebtorViewModel.Title & " " & HireViewModel.BillingLastName
-
-        End If
-
-        ' String.Format turns a Nothing narrative into "", so the email always receives a
-        ' string.
-        Dim Narrative As String = String.Format("{0}", HireViewModel.Narrative)
-
-        If Not Email = "" Then
-
-            Dim HireSendOfferReplyContext = Await SendOfferEmailAsync(HireViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, HireViewModel.ServiceType_ServiceTypeLK.FromEmail, "", HireViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, SalutationUsed, "", Narrative, "", "", "", "", 113003, MessageContentTemplateModel.MessageContentTypeEnum.SendNotificationEmail, False, HireViewModel.Debtor, HireViewModel.PupilID, HireViewModel.ActivityID, HireViewModel.ServiceType, Nothing)
-
-        End If
-
-
-    End Function
 
     ''' <summary>
     ''' For each study member, sends an offer and then the web link emails, choosing the debtor
@@ -295,23 +215,4 @@ Partial Public Class PupilActivityViewModelCollection
 
     End Function
 
-    ''' <summary>
-    ''' An event offer goes only when an address is held, a debtor is set and the delegate is
-    ''' also the booker.
-    ''' </summary>
-    Public Async Function PublishEventOfferEmailAsync(EventDelegateViewModel As EventDelegateViewModel) As Task
-        'see if an email address is held and if so
-        Dim Email As String = EventDelegateViewModel.Email
-        Dim MessageGuid As Guid
-
-        'In this case send EventDelegateViewModel to the correct pupil and EventDelegate and then the debtor depending on their availability
-
-        If Not Email = "" AndAlso Not EventDelegateViewModel.Debtor Is Nothing AndAlso
-            EventDelegateViewModel.Delegate = EventDelegateViewModel.Booker Then
-
-            Dim EventDelegateSendOfferReplyContext = Await SendOfferEmailAsync(EventDelegateViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, EventDelegateViewModel.ServiceType_ServiceTypeLK.FromEmail, "", EventDelegateViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, EventDelegateViewModel.FirstName, "", EventDelegateViewModel.Narrative, "", "", "", "", 100012, MessageContentTemplateModel.MessageContentTypeEnum.SendOfferEmail, False, EventDelegateViewModel.PupilID, EventDelegateViewModel.ServiceType, EventDelegateViewModel.ActivityID, EventDelegateViewModel.Debtor, Nothing)
-
-        End If
-
-    End Function
 End Class

@@ -8,25 +8,86 @@ Partial Public Class PupilActivityViewModelCollection
     Implements IActivityClientViewModel
     Implements IExcelViewModel
 
-    ''' <summary>
-    ''' Asks the debtor to accept the hire, only when Debtor is set.
-    ''' </summary>
     Public Async Function PublishHireRequestAcceptanceEmailAsync(HireViewModel As HireViewModel) As Task
+        'see if an email address is held and if so
+        Dim Email As String
+        Dim MessageGuid As Guid
+        Dim SalutationUsed As String
 
-        If HireViewModel.Debtor Is Nothing Then Exit Function
+        If Not HireViewModel.Debtor Is Nothing Then
 
-        Await SendPupilActivityEmailAsync(HireViewModel, True, "Hire Request Acceptance for " & HireViewModel.Narrative, MessageContentTemplateModel.MessageContentTypeEnum.HireRequestAcceptance, CommunicationInfoModel.CommunicationLinkTypeEnum.HireRequestAcceptance, String.Format("{0:dd-MMM-yy}", DateTime.Now.AddDays(5)))
+            ' When Debtor is set, DebtorViewModel and its lookup are read without a check, so
+            ' they are loaded first.
+            Await HireViewModel.LoadLookupDebtorAsync()
+            Email = HireViewModel.DebtorViewModel.LKDebtorViewModel.Email
+            SalutationUsed = HireViewModel.DebtorViewModel.LKDebtorViewModel.FirstName
+
+            If SalutationUsed.Length < 2 Then SalutationUsed = HireViewModel.DebtorViewModel.LKDebtorViewModel.Title & " " & HireViewModel.DebtorViewModel.LKDebtorViewModel.LastName
+
+        End If
+
+
+        ' If Debtor is Nothing, Email is never assigned and compares equal to "", so no email
+        ' is sent.
+        If Not Email = "" Then
+
+            Dim HireSendOfferReplyContext = Await SendOfferEmailAsync(HireViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, HireViewModel.ServiceType_ServiceTypeLK.FromEmail, "", HireViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, SalutationUsed, "", HireViewModel.Narrative, "", "", "", "", 140009, MessageContentTemplateModel.MessageContentTypeEnum.SendOfferEmail, False, HireViewModel.PupilID, HireViewModel.ServiceType, HireViewModel.ActivityID, HireViewModel.Debtor, Nothing)
+
+        End If
 
     End Function
 
     ''' <summary>
-    ''' Sends an assignment notice to the debtor, only when Debtor is set.
+    ''' Sends to the billing address with no debtor check. An empty billing address sends
+    ''' nothing.
+    ''' </summary>
+    Public Async Function PublishHireAcceptanceEmailAsync(HireViewModel As HireViewModel) As Task
+        'see if an email address is held and if so
+        Dim Email As String = HireViewModel.BillingEmail
+        Dim MessageGuid As Guid
+
+        'In this case send HireViewModel to the correct pupil and resource and then the debtor depending on their availability
+
+        If Not Email = "" Then
+
+            Dim HireSendOfferReplyContext = Await SendOfferEmailAsync(HireViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, HireViewModel.ServiceType_ServiceTypeLK.FromEmail, "", HireViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, HireViewModel.FirstName, "", HireViewModel.Narrative, "", "", "", "", 140038, MessageContentTemplateModel.MessageContentTypeEnum.SendScheduledEmail, False, HireViewModel.PupilID, HireViewModel.ServiceType, HireViewModel.ActivityID, HireViewModel.Debtor, Nothing)
+
+        End If
+
+    End Function
+
+    ''' <summary>
+    ''' Sends an assignment notice to the billing contact, only when Debtor is set.
     ''' </summary>
     Public Async Function PublishAssignmentEmailAsync(HireViewModel As HireViewModel) As Task
+        'see if an email address is held and if so
+        Dim Email As String
+        Dim MessageGuid As Guid
+        Dim SalutationUsed As String
 
-        If HireViewModel.Debtor Is Nothing Then Exit Function
+        If Not HireViewModel.Debtor Is Nothing Then
 
-        Await SendPupilActivityEmailAsync(HireViewModel, True, "Hire Assignment for " & HireViewModel.Narrative, MessageContentTemplateModel.MessageContentTypeEnum.HireAssignment, CommunicationInfoModel.CommunicationLinkTypeEnum.HireAssignment, Nothing)
+            ' The billing details are the debtor's, read from its lookup, which is loaded first.
+            Await HireViewModel.LoadLookupDebtorAsync()
+            Email = HireViewModel.BillingEmail
+            SalutationUsed = HireViewModel.BillingFirstName
+
+            ' The fallback takes the title from the debtor lookup but the surname from the
+            ' billing details.
+            If SalutationUsed.Length < 2 Then SalutationUsed = HireViewModel.DebtorViewModel.LKDebtorViewModel.Title & " " & HireViewModel.BillingLastName
+
+        End If
+
+        ' String.Format turns a Nothing narrative into "", so the email always receives a
+        ' string.
+        Dim Narrative As String = String.Format("{0}", HireViewModel.Narrative)
+
+        If Not Email = "" Then
+
+            Dim HireSendOfferReplyContext = Await SendOfferEmailAsync(HireViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, HireViewModel.ServiceType_ServiceTypeLK.FromEmail, "", HireViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, SalutationUsed, "", Narrative, "", "", "", "", 113003, MessageContentTemplateModel.MessageContentTypeEnum.SendNotificationEmail, False, HireViewModel.PupilID, HireViewModel.ServiceType, HireViewModel.ActivityID, HireViewModel.Debtor, Nothing)
+
+        End If
+
 
     End Function
 
@@ -59,14 +120,24 @@ Partial Public Class PupilActivityViewModelCollection
     End Function
 
     ''' <summary>
-    ''' An event offer goes only when a debtor is set: to the booker, or to the debtor when there
-    ''' is no booker.
+    ''' An event offer goes only when an address is held, a debtor is set and the delegate is
+    ''' also the booker.
     ''' </summary>
     Public Async Function PublishEventOfferEmailAsync(EventDelegateViewModel As EventDelegateViewModel) As Task
+        'see if an email address is held and if so
+        ' The delegate's own address is read from the pupil lookup, which is loaded first.
+        Await EventDelegateViewModel.EnsurePupilID_PupilLKLoadedAsync()
+        Dim Email As String = EventDelegateViewModel.PupilID_Email
+        Dim MessageGuid As Guid
 
-        If EventDelegateViewModel.Debtor Is Nothing Then Exit Function
+        'In this case send EventDelegateViewModel to the correct pupil and EventDelegate and then the debtor depending on their availability
 
-        Await SendPupilActivityEmailAsync(EventDelegateViewModel, Not EventDelegateViewModel.Booker.HasValue, "Event Offer for " & EventDelegateViewModel.Narrative, MessageContentTemplateModel.MessageContentTypeEnum.EventOffer, CommunicationInfoModel.CommunicationLinkTypeEnum.EventOffer, String.Format("{0:dd-MMM-yy}", DateTime.Now.AddDays(5)))
+        If Not Email = "" AndAlso Not EventDelegateViewModel.Debtor Is Nothing AndAlso
+            EventDelegateViewModel.PupilID = EventDelegateViewModel.Booker Then
+
+            Dim EventDelegateSendOfferReplyContext = Await SendOfferEmailAsync(EventDelegateViewModel.LKServiceTypeViewModel.EnquiryTelNo, EventDelegateViewModel.LKServiceTypeViewModel.FromEmail, "", EventDelegateViewModel.LKServiceTypeViewModel.ReplyEmail, Email, EventDelegateViewModel.FirstName, "", EventDelegateViewModel.Narrative, "", "", "", "", 100012, MessageContentTemplateModel.MessageContentTypeEnum.SendOfferEmail, False, EventDelegateViewModel.PupilID, EventDelegateViewModel.ServiceType, EventDelegateViewModel.ActivityID, EventDelegateViewModel.Debtor, Nothing)
+
+        End If
 
     End Function
 

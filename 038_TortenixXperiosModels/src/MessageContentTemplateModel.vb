@@ -537,6 +537,11 @@ Public Class MessageContentTemplateModel
         <Description("Generic")>
         Generic = 999999
 
+        ' The kinds the pupil activities' offer emails name; the template each sends is taken from
+        ' its message (PupilActivityViewModelCollection.SendOfferEmailAsync), else the generic one.
+        SendOfferEmail = Generic
+        SendScheduledEmail = Generic
+        SendNotificationEmail = Generic
         ' The names the pupil activity withdrawal, invitation and SLA screens use.
         AuditionWithdrawal = AuditionWithdrawalProcessed
         ExamSessionWithdrawal = ExamWithdrawalProcessed
