@@ -438,6 +438,10 @@ Partial Public Class AuditionApplicantViewModel
         Set(value As Boolean)
             If ChangePropertyValue(m_AuditionDetails_Expanded, value) Then
                 RaisePropertyChanged("AuditionDetails_Expanded")
+                ' Content loads only when the flag changes to True. Task.Run lets the setter
+                ' return before the load finishes, and collapsing does not stop a load already
+                ' started.
+                If value = True Then Task.Run(Sub() AuditionApplicantsCollection.LoadContentForSubsidy(Me))
             End If
         End Set
     End Property
@@ -594,8 +598,74 @@ Partial Public Class AuditionApplicantViewModel
     End Function
 
 
+    Private Shared ReadOnly logger As New Client.Logger
+
+    ''' <summary>
+    ''' The list the applicant stands in, whose applicants its audition details load through.
+    ''' </summary>
+    Private ReadOnly Property AuditionApplicantsCollection As PupilActivityViewModelCollection
+        Get
+            Return ParentCollection
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The applicants of that list (none without a list), among which the sibling list is found.
+    ''' </summary>
+    Private ReadOnly Property AduitionApplicantCollection As IEnumerable(Of AuditionApplicantViewModel)
+        Get
+            If ParentCollection Is Nothing Then Return New List(Of AuditionApplicantViewModel)
+            Return ParentCollection.VmList.OfType(Of AuditionApplicantViewModel)()
+        End Get
+    End Property
+
+    Private Async Function LoadLKAuditionApplicantItemsAsync() As Task(Of ServerReplyContext)
+        logger.Debug("LoadEventActivityLookupAsync Started")
+
+        ' Without a lookup nothing is fetched and no sibling list is built. A new
+        ' ServerReplyContext is returned instead.
+        If LKAuditionApplicantViewModel Is Nothing Then
+            Return New ServerReplyContext
+        Else
+            Dim dataprovider As Client.XperiosClient = New Client.XperiosClient()
+            ' SubsidyID and the sibling list are applied only when the fetch reports Ok. Any
+            ' other status is returned as is, and SiblingList keeps its previous value.
+            Dim serverReply = Await dataprovider.GetServerObjectAsync(LKAuditionApplicantViewModel, Tortenix.Xperios.Core.ServerObjectCommandEnum.GetActivityItem)
+            If serverReply.Status = ServerReplyCodeEnum.Ok Then
+                ' This runs after the fetch, so the lookup ends up holding this view model's
+                ' SubsidyID.
+                LKAuditionApplicantViewModel.SetValue("SubsidyID", Subsidy)
+                ' Applicants without a lookup or without a sibling group are skipped. This
+                ' applicant is excluded by comparing AuditionApplicantID with ActivityID.
+                ' Names keep collection order, including duplicates. No match gives an empty
+                ' list, not Nothing.
+                Dim siblingQuery = From sItem In AduitionApplicantCollection
+                                   Where sItem.LKAuditionApplicantViewModel IsNot Nothing
+                                   Where sItem.LKAuditionApplicantViewModel.SiblingID IsNot Nothing
+                                   Where sItem.LKAuditionApplicantViewModel.AuditionApplicantID <> ActivityID
+                                   Where sItem.LKAuditionApplicantViewModel.SiblingID = LKAuditionApplicantViewModel.SiblingID
+                                   Select sItem.LKAuditionApplicantViewModel.SiblingDsc
+
+                LKAuditionApplicantViewModel.SiblingList = siblingQuery.ToList
+            End If
+            Return serverReply
+        End If
+    End Function
+
+    ' ---------------------------
+    ' OVERRIDE FOR EVENTACTIVITY 
+    ' -----------------------------
     Public Overrides Async Function EnsurePupilActivityItemLoadedAsync() As Task(Of ServerReplyContext)
-        Return Await EnsureItemLoadedAsync()
+        ' The applicant lookup loads only after the base item loaded with Ok. On failure the
+        ' base reply goes back unchanged. On success the caller sees the lookup fetch's status
+        ' instead.
+        Dim serverReply As ServerReplyContext = Await MyBase.EnsurePupilActivityItemLoadedAsync()
+        If serverReply.Status = ServerReplyCodeEnum.Ok Then
+            Dim serverReply2 = Await LoadLKAuditionApplicantItemsAsync()
+            Return serverReply2
+        Else
+            Return serverReply
+        End If
     End Function
 
     Public Async Function LoadLookupAuditionEvidenceAsync() As Task(Of ServerReplyContext)

@@ -119,6 +119,10 @@ Partial Public Class AuditionApplicantViewModel
       Await Me.EnsurePupilID_PupilLKLoadedAsync()
    End Function
 
+   Private Async Function LoadAuditionApplicantItemsLookupAsync() As Task
+      Await Me.LoadLKAuditionApplicantItemsAsync()
+   End Function
+
 #End Region
 
 End Class

@@ -131,17 +131,24 @@ Partial Public Class AuditionApplicantViewModel
 #Region " TabControl "
 
     ''' <summary>
-    ''' Tab 6 loads its journal only once. Other indexes load nothing,
+    ''' Tabs 1-3 load on every visit. Tab 6 loads its journal only once. Other indexes load nothing,
     ''' but the toolbar is always refreshed.
     ''' </summary>
     Public Overrides Sub TabIndexChanged(NewTabIndex As Integer)
         Select Case NewTabIndex
+            Case 1
+                Task.Run(AddressOf LoadFirstTabAsync)
+            Case 2
+                Task.Run(AddressOf LoadSecondTabAsync)
+            Case 3
+                Task.Run(AddressOf LoadThirdTabAsync)
+                Exit Select
             Case 6
                 If Contact_ActivityJournalLoaded = False Then
                     ' Raised before the load starts so the bound collection is picked up when the
                     ' tab first appears.
                     RaisePropertyChanged("Contact_ActivityJournalViewModelCollection")
-                    Task.Run(Function() Me.ProcessLoadJournalAsync(If(Me.Booker, If(Me.Debtor, Me.PupilID)).Value))
+                    Task.Run(AddressOf LoadActivityJournalAsync)
                 End If
                 Exit Select
         End Select

@@ -68,36 +68,26 @@ Partial Public Class AuditionApplicantViewModel
         Me.InitialiseViewModel()
     End Sub
     Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-        Return Await GetItemAsync(AuditionApplicant, IncludeDependantsMask)
+        Dim ServerReplyContext As ServerReplyContext
+        ServerReplyContext = Await RunLoadSingleItemAsync()
+        ' The loading flag is pushed False once the load finishes, whether or not a reply came
+        ' back.
+        IsLoadingDataSubject.OnNext(False)
+        If ServerReplyContext IsNot Nothing Then
+            Return ServerReplyContext
+        End If
+        Return Nothing
     End Function
-    ''' <summary>
-    ''' Bit 1 of IncludeDependantsMask loads the items and bit 2 the time slots (see
-    ''' AfterGetItemAsync). A successful reply with no model becomes a not-found failure.
-    ''' </summary>
     Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-        Me.IncludeDependantsMask = IncludeDependantsMask
-        If Not Await UpdateRequiredAsync() Then
-            Return New ServerReplyContext()
+        Dim ServerReplyContext As ServerReplyContext
+        ' This overload loads the record with the given ID, then clears the loading flag the same
+        ' way as the parameterless overload.
+        ServerReplyContext = Await RunLoadSingleItemAsync(ID)
+        IsLoadingDataSubject.OnNext(False)
+        If ServerReplyContext IsNot Nothing Then
+            Return ServerReplyContext
         End If
-        If ParentCollection Is Nothing Then
-            LookupsLoaded = Await LoadLookupsAsync()
-        End If
-        BeforeGetItem()
-        Dim applicantReply As ServerModelReplyContext(Of AuditionApplicantModel) = Await New AuditionApplicantProxy(UseMaster, False).GetAuditionApplicantModelAsync(ID, Me.IncludeDependantsMask)
-        If applicantReply.Success Then
-            If applicantReply.Model Is Nothing Then
-                applicantReply.ResultInformation = ""
-                applicantReply.Success = False
-                applicantReply.ErrorContext = New ErrorContext(String.Format("AuditionApplicant with ID {0} not found", ID))
-                Return applicantReply.ToServerReplyContext()
-            End If
-            ItemModel = applicantReply.Model
-            Me.ID = ID
-            Await LoadLinkedTablesAsync()
-            Await AfterGetItemAsync()
-            Modified = False
-        End If
-        Return applicantReply.ToServerReplyContext()
+        Return Nothing
     End Function
 
     Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
@@ -133,30 +123,49 @@ Partial Public Class AuditionApplicantViewModel
         AuditionApplicantTimeSlotViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.LastRecord)
         Return VM
     End Function
-    ''' <summary>
-    ''' Each step runs only if the one before it succeeded. Modified is cleared and the lookup copy
-    ''' is refreshed only after the save and the after-update code both succeed.
-    ''' </summary>
     Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
-        Dim reply As ServerReplyContext
+        SaveDataInProgress = True
 
-        reply = Await Me.BeforeUpdateUserCodeAsync()
-
-        If reply.Success Then
-            Dim proxy As New AuditionApplicantProxy(Me.UseMaster, False)
-            reply = Await proxy.UpdateAuditionApplicantModelAsync(Me.ItemModel)
-
-            If reply.Success Then
-                reply = Await Me.AfterUpdateUserCodeAsync()
+        Dim ServerReply As ServerReplyContext
+        Dim ModifiedChildModels As ObjectCollection(Of IBaseModel) = Model.GetModifiedChildren
+        Dim ChildModError As Boolean = False
+        ' Children are saved one after another, each awaited before the next starts, in the order
+        ' GetModifiedChildren returns them. A failing child does not stop the loop, so the
+        ' children after it are still saved.
+        For Each Child As IBaseModel In ModifiedChildModels
+            Dim ChildServerReply As ServerReplyContext
+            ChildServerReply = Await Child.SaveDataAsync()
+            ' A Nothing reply counts as a failure. OrElse stops the test before RecordReply would
+            ' be read from a Nothing reply.
+            If ChildServerReply Is Nothing OrElse ChildServerReply.RecordReply.ReplyStatus = ServerReplyContext.ServerReplyStatusEnum.Error Then
+                ChildModError = True
+                SaveDataInProgress = False
             End If
-
-            If reply.Success Then
-                Me.Modified = False
-                Await Me.UpdateLKDataAsync(proxy)
-            End If
+        Next
+        ' Change notifications go out only when at least one child was attempted, so a save with
+        ' nothing modified raises no IsModified change.
+        If ModifiedChildModels.Count > 0 Then
+            RaisePropertyChanged("IsModified")
+            DataModifiedSubject.OnNext(TortenixCoreEnums.ViewModelDataChangedEnum.CheckModelChanged)
         End If
-
-        Return reply
+        ' The count covers every modified child that was attempted, including any whose save
+        ' failed. One child gives "Saved 1 Audition records." with no second argument. Three give
+        ' "Saved 3 Audition records." with "Saved" as the second argument. Zero takes that same
+        ' branch with 0.
+        If ModifiedChildModels.Count = 1 Then
+            ServerReply = ServerReplyContext.CreateSingleServerReplyContext("Saved 1 Audition records.")
+            ServerReply.ReferenceDependantChildItems = True
+        Else
+            ServerReply = ServerReplyContext.CreateSingleServerReplyContext($"Saved {ModifiedChildModels.Count} Audition records.", "Saved")
+            ServerReply.ReferenceDependantChildItems = True
+        End If
+        If ChildModError Then
+            SaveDataInProgress = False
+        End If
+        ' SaveDataInProgress is cleared on every path that reaches the return, whether or not a
+        ' child failed.
+        SaveDataInProgress = False
+        Return ServerReply
     End Function
     ''' <summary>
     ''' Pushes the saved applicant into the lookup store, or removes it from there.

@@ -948,21 +948,31 @@ Public ReadOnly Property DiscountCodeID_NoUsed() As Integer
     ''' later changes.
     ''' </summary>
     Public Async Function EnsureInvoiceTransID_DLInvoiceLKLoadedAsync() As Task
-        If Me.m_InvoiceTransID_DLInvoiceLK Is Nothing AndAlso Me.InvoiceTransID IsNot Nothing Then
+        If Me.DLInvoiceLK Is Nothing AndAlso Me.InvoiceTransID IsNot Nothing Then
             ' The check above and this assignment are separated by the Await, so overlapping
-            ' calls can each start a load, and the call that finishes last sets the lookup.
-            ' A failed load leaves it Nothing, so a later call will try again.
-            Dim Reply As ServerLKModelReplyContext(Of LKDLInvoiceModel) = Await New DLInvoiceProxy(Me.UseMaster, False).DLInvoiceLookupItemAsync(CType(Me.InvoiceTransID, Guid))
-            If Not Reply.Success Then
-                DisplayErrorMessage("Lookup DLInvoice", Reply.ErrorContext, Nothing)
-            Else
-                Me.m_InvoiceTransID_DLInvoiceLK = New LKDLInvoiceViewModel With {.LKDLInvoiceModel = Reply.Model}
-                RaisePropertyChanged("InvoiceTransID_DLInvoiceLK")
-                RaisePropertyChanged("InvoiceTransID_DisplayName")
-                Me.LookupPopulated("InvoiceTransID_DLInvoiceLK")
-            End If
+            ' calls can each start a load, and the call that finishes last sets the property.
+            ' If the loader yields Nothing, a later call will try again.
+            Me.DLInvoiceLK = Await JoinLoader.EnsureLKLoaded(Of LKDLInvoiceViewModel)("tblInvoice", {{"InvoiceTransID", Me.InvoiceTransID}})
         End If
     End Function
+
+    ''' <summary>
+    ''' The invoice lookup as its loader reads and sets it: the held lookup of InvoiceTransID_DLInvoiceLK
+    ''' (its field, as that getter starts the loader), and on setting the notifications of the
+    ''' lookup and of the name shown for it.
+    ''' </summary>
+    Private Property DLInvoiceLK As LKDLInvoiceViewModel
+        Get
+            Return m_InvoiceTransID_DLInvoiceLK
+        End Get
+        Set(value As LKDLInvoiceViewModel)
+            m_InvoiceTransID_DLInvoiceLK = value
+            If value Is Nothing Then Return
+            RaisePropertyChanged("InvoiceTransID_DLInvoiceLK")
+            RaisePropertyChanged("InvoiceTransID_DisplayName")
+            Me.LookupPopulated("InvoiceTransID_DLInvoiceLK")
+        End Set
+    End Property
 #End Region
 
 #End Region

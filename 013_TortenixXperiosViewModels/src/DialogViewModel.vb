@@ -254,6 +254,20 @@ Public MustInherit Class DialogViewModel
         Return Await Task.FromResult(True)
     End Function
 
+    ''' <summary>
+    ''' The drop command's work (DropExecuteAsync), as the drag-and-drop interface calls it.
+    ''' </summary>
+    Private Function IDragAndDropCollectionViewModel_DropExecuteAsync(DropDetail As DropDetail) As Task Implements IDragAndDropCollectionViewModel.DropExecuteAsync
+        Return DropExecuteAsync(DropDetail)
+    End Function
+
+    ''' <summary>
+    ''' A dialog holds no record of its own to load.
+    ''' </summary>
+    Private Function IDragAndDropCollectionViewModel_EnsureItemLoadedAsync() As Task(Of ServerReplyContext) Implements IDragAndDropCollectionViewModel.EnsureItemLoadedAsync
+        Return Task.FromResult(New ServerReplyContext)
+    End Function
+
     Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)
         Dim ReplyContext As ServerReplyContext
 

@@ -721,6 +721,9 @@ Partial Public Class EventViewModel
         If GetType(ListType) Is GetType(LKServiceTypeViewModel) AndAlso ServiceTypeLK IsNot Nothing Then
             ' Archived service types are never offered for selection.
             Return CType(Me.ServiceTypeLK.Where(Function(x) x.Archive = False), IEnumerable(Of ListType))
+        ElseIf GetType(ListType) Is GetType(LKVenueRoomViewModel) AndAlso VenueRoomLK IsNot Nothing Then
+            ' Rooms are limited to unarchived rooms of the event's current venue (its centre).
+            Return CType(Me.VenueRoomLK.Where(Function(x) x.Archive = False AndAlso x.VenueID = CentreID), IEnumerable(Of ListType))
         Else
             ' Any other list type returns Nothing, not an empty list.
             Return Nothing

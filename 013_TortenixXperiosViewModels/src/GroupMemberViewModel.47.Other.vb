@@ -12,14 +12,4 @@ Partial Public Class GroupMemberViewModel
         Return Await MyBase.GetPupilActivityAsync
     End Function
 
-
-            Case 1
-                Task.Run(Async Function()
-                             Dim ServerReply = Await Me.GetAdditionalChargesAsync()
-                         End Function)
-
-            Case 3
-                Task.Run(Async Function()
-                             Dim ServerReply = Await Me.GetPupilStatementAsync()
-                         End Function)
 End Class

@@ -155,6 +155,16 @@ Partial Public Class GroupMemberViewModel
                              Dim ServerReply = Await Me.LoadLookupGroupEvidenceAsync()
                          End Function)
 
+            Case 1
+                Task.Run(Async Function()
+                             Dim ServerReply = Await Me.GetAdditionalChargesAsync()
+                         End Function)
+
+            Case 3
+                Task.Run(Async Function()
+                             Dim ServerReply = Await Me.GetPupilStatementAsync()
+                         End Function)
+
             ' The journal loads only once, while Contact_ActivityJournalLoaded is false. The
             ' collection change is raised before the load starts.
             Case 6  'Journal

@@ -963,23 +963,23 @@ Partial Public Class GroupViewModel
                         ' the list is filled. Nothing after this point in the setter may rely on
                         ' the loaded data.
                         Task.Run(Async Sub()
-                                     Await Me.PupilActivityViewModelCollection.CurrentListSelectedItem.EnsurePupilActivityItemLoadedAsync()
+                                     Await Me.PupilActivityViewModelCollection.LoadCurrentChildren()
                                  End Sub)
                     ElseIf Me.PupilActivityViewModelCollection.VmList.Count > 0 Then
                         Task.Run(Async Sub()
-                                     Await Me.PupilActivityViewModelCollection.LoadMembersLookupByGroupAsync(Me.GroupID)
+                                     Await Me.PupilActivityViewModelCollection.LoadCurrent()
                                  End Sub)
                     End If
 
                 Case 2
                     Me.PupilActivityViewModelCollection.DataGridUID = "dgAlumni"
                     Task.Run(Async Sub()
-                                 Await Me.PupilActivityViewModelCollection.LoadMembersLookupByGroupAsync(Me.GroupID)
+                                 Await Me.PupilActivityViewModelCollection.LoadAlumni()
                              End Sub)
                 Case 1
                     Me.PupilActivityViewModelCollection.DataGridUID = "dgWaiting"
                     Task.Run(Async Sub()
-                                 Await Me.PupilActivityViewModelCollection.LoadMembersLookupByGroupAsync(Me.GroupID)
+                                 Await Me.PupilActivityViewModelCollection.LoadWaiting()
                              End Sub)
             End Select
             ' Set straight away, before the load just started has finished. It is set whatever

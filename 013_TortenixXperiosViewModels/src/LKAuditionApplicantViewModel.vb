@@ -324,6 +324,54 @@ Public Class LKAuditionApplicantViewModel
        End Property
 
        ''' <summary>
+       ''' The applicant's key, under the name the sibling list compares (AuditionApplicantViewModel).
+       ''' </summary>
+       Public ReadOnly Property AuditionApplicantID As Guid
+           Get
+               Return ID
+           End Get
+       End Property
+
+       ''' <summary>
+       ''' The sibling group the applicant's pupil belongs to: the pupils of one debtor are siblings
+       ''' (as the sibling searches of PupilProxy take them). Nothing without a debtor.
+       ''' </summary>
+       Public ReadOnly Property SiblingID As Guid?
+           Get
+               Return Debtor
+           End Get
+       End Property
+
+       ''' <summary>
+       ''' How the applicant shows in a sibling's list: the pupil's name.
+       ''' </summary>
+       Public ReadOnly Property SiblingDsc As String
+           Get
+               Return Trim(FirstName & " " & LastName)
+           End Get
+       End Property
+
+       ''' <summary>
+       ''' The subsidy of the applicant's record, as AuditionApplicantViewModel hands it on once the
+       ''' row is read again.
+       ''' </summary>
+       Public Property SubsidyID As Guid?
+
+       ''' <summary>
+       ''' The names of the applicant's siblings among the applicants of the same list.
+       ''' </summary>
+       Public Property SiblingList As List(Of String)
+           Get
+               Return m_SiblingList
+           End Get
+           Set(value As List(Of String))
+               m_SiblingList = value
+               RaisePropertyChanged("SiblingList")
+           End Set
+       End Property
+       Private m_SiblingList As New List(Of String)
+
+       ''' <summary>
        ''' Loads at most once. If a model is already set, the ID argument is ignored, even when it
        ''' differs from the loaded record.
        ''' </summary>

@@ -137,6 +137,14 @@ Public Class LKSubjectViewModel
             RaisePropertyChanged("LKSubjectModel")
         End Set
     End Property
+    ''' <summary>
+    ''' The subject's key, as a dropped list entry names it.
+    ''' </summary>
+    Public ReadOnly Property VmID As Guid
+        Get
+            Return ID
+        End Get
+    End Property
     Public Overrides ReadOnly Property ID As Guid
         Get
             ' In design mode or without a model, ID is the all-zero Guid.

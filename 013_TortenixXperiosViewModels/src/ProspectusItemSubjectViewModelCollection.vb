@@ -516,6 +516,21 @@ Public Class ProspectusItemSubjectViewModelCollection
         Return New ServerReplyContext()
     End Function
 
+    ''' <summary>
+    ''' The item's subject row for one subject of the source list (a subject dropped on the item),
+    ''' read from the lookups; Nothing when the item holds none. A virtual row is read without
+    ''' being put in the list.
+    ''' </summary>
+    Public Async Function GetLookupBySourceListChildAsync(ByVal ProspectusItem As Guid, ByVal Subject As Guid, Optional ByVal Virtual As Boolean = False) As Task(Of ProspectusItemSubjectViewModel)
+        Using SD = New ProspectusItemSubjectProxy(Me.UseMaster, False)
+            Dim lkServerReply = Await SD.ProspectusItemSubjectLookupByProspectusItemAsync(ProspectusItem)
+            If Not lkServerReply.Success Then Return Nothing
+            Dim lkModel = lkServerReply.ModelList.FirstOrDefault(Function(x) x.Subject = Subject)
+            If lkModel Is Nothing Then Return Nothing
+            Return New ProspectusItemSubjectViewModel(Me, Not Virtual, Nothing, New LKProspectusItemSubjectViewModel() With {.LKProspectusItemSubjectModel = lkModel}, False)
+        End Using
+    End Function
+
 #End Region
 
 End Class

@@ -67,18 +67,15 @@ Partial Public Class ProspectusItemViewModel
         Return New ServerReplyContext
     End Function
 
-    ''' <summary>
-    ''' A subject dropped from the unallocated list is added to this item's subjects.
-    ''' </summary>
-    Public Async Function DropExecuteAsync(DropDetail As DropDetail) As Task
-        Dim LKSubject = TryCast(DropDetail?.DropData, LKSubjectViewModel)
-        If LKSubject Is Nothing Then Return
-        AddProspectusItemSubject().Subject = LKSubject.ID
-        RaisePropertyChanged("ProspectusItemSubjectUnallocatedList")
-        Await Task.CompletedTask
-    End Function
+    Public Async Function DropExecuteAsync(DropDetail As DropDetail) As Task Implements IDragAndDropCollectionViewModel.DropExecuteAsync
+        Dim sourceList = TryCast(DropDetail.SourceParent, LKSubjectViewModel)
+        'Get the lookup item first
+        Dim virtualLookup = Await ProspectusItemSubjectViewModelCollection.GetLookupBySourceListChildAsync(ProspectusItem,
+                                                                                     sourceList.VmID, True)
+        MoveListItem(Me.ProspectusItemSubjectViewModelCollection, Me.ProspectusItemSubjectUnallocatedList, DropDetail)
 
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+    End Function
+    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext) Implements IDragAndDropCollectionViewModel.EnsureItemLoadedAsync
         If Not ItemModel Is Nothing Then Return New ServerReplyContext
         Dim getReply = Await GetItemAsync
         Return getReply
@@ -120,4 +117,18 @@ Partial Public Class ProspectusItemViewModel
         Modified = False
         Return reply.ToServerReplyContext
     End Function
+
+    ''' <summary>
+    ''' Moves the dropped subject from the unallocated list (Source) into the item's subjects
+    ''' (Target): a subject row for it is added to the item, and the unallocated list, which leaves
+    ''' out the item's subjects, is read again. A subject that is not in the unallocated list moves
+    ''' nowhere.
+    ''' </summary>
+    Private Sub MoveListItem(Target As ProspectusItemSubjectViewModelCollection, Source As List(Of LKSubjectViewModel), DropDetail As DropDetail)
+        Dim LKSubject = TryCast(DropDetail.DropData, LKSubjectViewModel)
+        If LKSubject Is Nothing OrElse Source Is Nothing OrElse Not Source.Any(Function(x) x.ID = LKSubject.ID) Then Return
+        AddProspectusItemSubject().Subject = LKSubject.ID
+        RaisePropertyChanged("ProspectusItemSubjectUnallocatedList")
+    End Sub
+
 End Class

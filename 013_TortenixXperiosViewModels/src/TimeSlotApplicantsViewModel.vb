@@ -119,4 +119,19 @@ Public Class TimeSlotApplicantsViewModel
             Await ExamSessionViewModel.DropExecuteAsync(CType(Param, DropDetail))
         End If
     End Function
+
+
+    ''' <summary>
+    ''' The drop command's work, as the drag-and-drop interface calls it.
+    ''' </summary>
+    Private Function IDragAndDropCollectionViewModel_DropExecuteAsync(DropDetail As DropDetail) As Task Implements IDragAndDropCollectionViewModel.DropExecuteAsync
+        Return DropCommandExecuteAsync(DropDetail)
+    End Function
+
+    ''' <summary>
+    ''' A column holds no record of its own to load (its audition or exam session holds the applicants).
+    ''' </summary>
+    Private Function IDragAndDropCollectionViewModel_EnsureItemLoadedAsync() As Task(Of ServerReplyContext) Implements IDragAndDropCollectionViewModel.EnsureItemLoadedAsync
+        Return Task.FromResult(New ServerReplyContext)
+    End Function
 End Class

@@ -361,9 +361,12 @@ Public Class UserRightViewModelCollection
 
     Next
 
-
-    ' The parent is marked modified, so the allocated groups are saved with it.
-    Me.ParentViewModel.Modified = True
+    ' The parent is marked modified here only when change notification was off. When it is
+    ' already on, no modified state is set by this method.
+    If Me.ParentViewModel.ChangeNotificationEnabled = False Then
+      Me.ParentViewModel.EnableChangeNotification()
+      Me.ParentViewModel.SetModifiedState(True)
+    End If
 
     ' AvailableGroups is computed on every read, so raising this is what makes a bound list drop
     ' the groups just allocated.

@@ -91,6 +91,54 @@ Public Class ServerReplyContext
     Public Property ServerMessage As String = ""
 
     ''' <summary>
+    ''' The reply's outcome as a status code: Ok when it succeeded.
+    ''' </summary>
+    Public ReadOnly Property Status As ServerReplyCodeEnum
+        Get
+            Return If(Success, ServerReplyCodeEnum.Ok, ServerReplyCodeEnum.Error)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The status of a record's reply, as a save of several records reads each one's.
+    ''' </summary>
+    Public Enum ServerReplyStatusEnum
+        Ok = 0
+        [Error] = 1
+    End Enum
+
+    ''' <summary>
+    ''' The reply for the record it was given for: this reply.
+    ''' </summary>
+    Public ReadOnly Property RecordReply As ServerReplyContext
+        Get
+            Return Me
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The record reply's status: Error when it failed.
+    ''' </summary>
+    Public ReadOnly Property ReplyStatus As ServerReplyStatusEnum
+        Get
+            Return If(Success, ServerReplyStatusEnum.Ok, ServerReplyStatusEnum.Error)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Set on the reply of a save that covered the record's dependant child records.
+    ''' </summary>
+    Public Property ReferenceDependantChildItems As Boolean
+
+    ''' <summary>
+    ''' A successful reply that tells the user what was done (ServerMessage), under a title
+    ''' (ResultInformation).
+    ''' </summary>
+    Public Shared Function CreateSingleServerReplyContext(Message As String, Optional Title As String = "") As ServerReplyContext
+        Return New ServerReplyContext With {.ServerMessage = Message, .ResultInformation = Title}
+    End Function
+
+    ''' <summary>
     ''' Whether the reply was abandoned (Abort), under the name the fee calculation's callers read.
     ''' </summary>
     Public ReadOnly Property Cancel As Boolean

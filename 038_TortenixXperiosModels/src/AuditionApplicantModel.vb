@@ -190,4 +190,17 @@ Public Class AuditionApplicantModel : Inherits PupilActivityModel
     Return NewAuditionApplicantTimeSlot
   End Function
 
+  ''' <summary>
+  ''' The records a save of this applicant has to write: the applicant itself (its proxy writes its
+  ''' items and time slots with it) when it, an item or a time slot was added, changed or deleted.
+  ''' </summary>
+  Public Function GetModifiedChildren() As ObjectCollection(Of IBaseModel)
+    Dim Children As New ObjectCollection(Of IBaseModel)
+    If IsAddedOrModifiedOrDeleted() OrElse AuditionApplicantItemModels.Any(Function(x) x.IsAddedOrModifiedOrDeleted()) OrElse
+        AuditionApplicantTimeSlotModels.Any(Function(x) x.IsAddedOrModifiedOrDeleted()) Then
+      Children.Add(Me)
+    End If
+    Return Children
+  End Function
+
 End Class

@@ -78,6 +78,14 @@ Partial Public Class BaseViewModel
         End Try
         Return Nothing
     End Function
+    ''' <summary>
+    ''' Sets the property of that name, GetValue's counterpart: a name with no writable property
+    ''' sets nothing.
+    ''' </summary>
+    Public Sub SetValue(PropertyName As String, Value As Object)
+        Dim Prop = Me.GetType().GetProperty(PropertyName)
+        If Prop IsNot Nothing AndAlso Prop.CanWrite Then Prop.SetValue(Me, Value, Nothing)
+    End Sub
     Public Overridable Function UserDefinedToolTip(PropertyName As String) As String
         Return ""
     End Function

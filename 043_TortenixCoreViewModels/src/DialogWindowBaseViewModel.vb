@@ -163,6 +163,21 @@ Public MustInherit Class DialogWindowBaseViewModel
 
 	Public Overridable Sub DropExecute(ByVal DropDetail As DropDetail)
 	End Sub
+
+	''' <summary>
+	''' The drop command's work (DropExecute), as the drag-and-drop interface calls it.
+	''' </summary>
+	Private Function IDragAndDropCollectionViewModel_DropExecuteAsync(DropDetail As DropDetail) As Task Implements IDragAndDropCollectionViewModel.DropExecuteAsync
+		DropExecute(DropDetail)
+		Return Task.CompletedTask
+	End Function
+
+	''' <summary>
+	''' A dialog holds no record of its own to load.
+	''' </summary>
+	Private Function IDragAndDropCollectionViewModel_EnsureItemLoadedAsync() As Task(Of ServerReplyContext) Implements IDragAndDropCollectionViewModel.EnsureItemLoadedAsync
+		Return Task.FromResult(New ServerReplyContext)
+	End Function
 #End Region
 
 #Region "Help"

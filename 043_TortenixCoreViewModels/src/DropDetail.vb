@@ -8,4 +8,13 @@ Public Class DropDetail
     Public Property DestinationTag As String
     Public Property DestinationDataContext As Object
     Public Property DropData As Object
+
+    ''' <summary>
+    ''' The item dragged out of its source list (the dropped data).
+    ''' </summary>
+    Public ReadOnly Property SourceParent As Object
+        Get
+            Return DropData
+        End Get
+    End Property
 End Class

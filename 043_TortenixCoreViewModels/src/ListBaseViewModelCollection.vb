@@ -977,6 +977,20 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
         Await Task.CompletedTask
     End Function
 
+    ''' <summary>
+    ''' The drop command's work (DropExecuteAsync), as the drag-and-drop interface calls it.
+    ''' </summary>
+    Private Function IDragAndDropCollectionViewModel_DropExecuteAsync(DropDetail As DropDetail) As Task Implements IDragAndDropCollectionViewModel.DropExecuteAsync
+        Return DropExecuteAsync(DropDetail)
+    End Function
+
+    ''' <summary>
+    ''' A list holds no record of its own to load (its parent's record holds it).
+    ''' </summary>
+    Private Function IDragAndDropCollectionViewModel_EnsureItemLoadedAsync() As Task(Of ServerReplyContext) Implements IDragAndDropCollectionViewModel.EnsureItemLoadedAsync
+        Return Task.FromResult(New ServerReplyContext)
+    End Function
+
     'A theory about dragging......
     'OnLeftButtonDown, check if the control is draggable - if not then go on the hittest in the xaml (which prevents moving). But allows Left down.
     'Put the control into a draggable mode. (On the viewmodel) 
