@@ -1,0 +1,33 @@
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.ViewModels
+Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
+Imports Xunit
+
+' Issue 16, round 2 (013 audition/event/group classes): an event's room picker (EventViewModel.17
+' GetAvailableLK, its first-commit room branch back) offers the unarchived rooms of the event's own
+' venue only.
+Public Class Round2AETests
+
+    <Fact>
+    Public Sub AnEventsRoomPickerOffersTheUnarchivedRoomsOfItsVenue()
+        Dim IsDesignMode = Bootstrapper.IsDesignMode
+        Bootstrapper.IsDesignMode = False
+        Try
+            Dim Venue = Guid.NewGuid
+            Dim Hall As New LKVenueRoomModel With {.VenueRoom = Guid.NewGuid, .VenueID = Venue, .RoomDsc = "Hall"}
+            Dim Closed As New LKVenueRoomModel With {.VenueRoom = Guid.NewGuid, .VenueID = Venue, .RoomDsc = "Old hall", .Archive = True}
+            Dim Elsewhere As New LKVenueRoomModel With {.VenueRoom = Guid.NewGuid, .VenueID = Guid.NewGuid, .RoomDsc = "Studio"}
+            Dim Card As New EventViewModel
+            Card.ItemModel = New EventModel With {.CentreID = Venue}
+            Card.VenueRoomLK = {Hall, Closed, Elsewhere}.Select(Function(x) New LKVenueRoomViewModel With {.LKVenueRoomModel = x}).ToList()
+
+            Dim Offered = Card.GetAvailableLK(Of LKVenueRoomViewModel)().Select(Function(x) x.ID).ToArray()
+
+            Assert.Equal({Hall.VenueRoom}, Offered)
+        Finally
+            Bootstrapper.IsDesignMode = IsDesignMode
+        End Try
+    End Sub
+
+End Class
