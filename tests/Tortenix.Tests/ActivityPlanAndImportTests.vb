@@ -285,6 +285,8 @@ Partial Public Class ActivityPlanAndImportTests
         Await SyncOnceAsync()
         CreateLocalTables()
         Dim Card = Await OpenScheduleAsync(School)
+        ' The card's own load, which puts the school's schedule keys (Add Pupil) on its toolbar.
+        Assert.True((Await Within("Load", Card.InitialiseDataloadAsync())).Success)
         Dim Schedule = Card.ActivityPlanViewModelCollection
         Dim Shown = Schedule.VmList.Single(Function(x) x.ActivityPlan = Plan.ActivityPlan)
         Await Schedule.SetCurrentListItemAsync(Shown)
