@@ -80,56 +80,232 @@ Partial Public Class ActivityPlanYearViewModel
     End Function
 
     ''' <summary>
-    ''' Applies an amended entry to the entries of this plan year that follow it, when
-    ''' ApplyChangeToAllFollowing is set: they move by the same shift from OrgStartDateTime
-    ''' (only when EditDayAndTime) and take its duration and room. Make-up entries keep their own
-    ''' dates. The changes are saved with the plan.
+    ''' Rebuilds diaries from the amended entry's projected start up to the year's end date.
+    ''' Activity, venue and venue sub non-working time are gathered first, then persisted
+    ''' diaries are purged before any new ones are made.
     ''' </summary>
     Public Async Function DiariseEntryChangedAsync(AmendedDiaryViewModel As DiaryViewModel, EditDayAndTime As Boolean, Optional TeacherList As Dictionary(Of Guid, TeacherInfo) = Nothing) As Threading.Tasks.Task(Of ServerReplyContext)
-        Dim ReplyContext = Await LoadDiaryAsync()
-        If ReplyContext.Success = False OrElse ActivityPlanViewModelCollection.ApplyChangeToAllFollowing = False Then Return ReplyContext
 
-        Dim Shift As TimeSpan = TimeSpan.Zero
-        If EditDayAndTime AndAlso AmendedDiaryViewModel.StartDateTime IsNot Nothing AndAlso AmendedDiaryViewModel.OrgStartDateTime IsNot Nothing Then
-            Shift = AmendedDiaryViewModel.StartDateTime.Value - AmendedDiaryViewModel.OrgStartDateTime.Value
-        End If
+        'we have the diary view model
+        'discover what property got changed and then redraw the diaries
+        'from this point onward
+        'THIS IMPORTANT
+        With AmendedDiaryViewModel
 
-        For Each FollowingDiaryViewModel In (From x In ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList
-                                             Where x.ActivityPlanYear = Me.ActivityPlanYear AndAlso x.MakeUp = False AndAlso x IsNot AmendedDiaryViewModel AndAlso
-                                                   x.SessionNo >= AmendedDiaryViewModel.SessionNo).ToList
-            Await FollowingDiaryViewModel.EnsureItemLoadedAsync()
-            If FollowingDiaryViewModel.StartDateTime IsNot Nothing Then FollowingDiaryViewModel.StartDateTime = FollowingDiaryViewModel.StartDateTime.Value + Shift
-            FollowingDiaryViewModel.Duration = AmendedDiaryViewModel.Duration
-            FollowingDiaryViewModel.VenueRoom = AmendedDiaryViewModel.VenueRoom
-        Next
+            'in this instance we need to rebuild the activity..
+            'we have a number of venue schedules amongst other things
+            If Not ActivityPlanViewModel.VenueActivityPlanScheduleGuid Is Nothing AndAlso Not Me.DefaultVenueControlsSchedule = True Then
 
-        RefreshDiaryTermSummaryViewModelList()
-        Return New ServerReplyContext
+                'rebuild the schedules template list
+                ScheduleTemplateModelList = Nothing
+
+                ' Same condition as the venue rebuild for existing activities: only when the
+                ' plan has a venue schedule and the venue does not control the default.
+                GetVenueScheduleTemplateViewModels()
+
+
+            End If
+
+            'see if we need to adopt a group based schedule
+            'pass in the object & the default schedule zerod event argument list
+            Dim PupilDiaryTransitionConstraints As List(Of TransitionConstraint) = ActivityPlanViewModelCollection.GroupedDiaryViewModelCollection.GetConstraintsForPupilInGroupsAssociatedToActivityGroups(AmendedDiaryViewModel.Pupil?.PupilInfo.PupilActivityID, ActivityPlanViewModel.ActivityPlan, ActivityPlanYear, False)
+
+            'there are none so delcare as empty
+            If PupilDiaryTransitionConstraints Is Nothing Then PupilDiaryTransitionConstraints = New List(Of TransitionConstraint)
+
+
+            'UPDATED VENUE TIMES ARE HYPOTHETICAL ONLY FOR THE CRITERIA THAT DRIVES WHICH NWT IS USED
+            'FOR ANY SUBSEQUENT DIARY'S IN FUTURE WEEKS
+            'THEY ARE NOT APPLIED TO NWT IN THE PAST
+            Dim ActivityNonWorkingTimeList As List(Of NonWorkingTimeModel) = ActivityPlanViewModelCollection.NonWorkingTimeViewModelCollection.GetYearNonWorkingTimeList(Me, ActivityDiaryViewModel.ProjStart)
+
+            ' Venue non-working time is selected by the weekday of the amended entry's
+            ' projected start, not by its date.
+            Dim VenueNonWorkingTimeList As List(Of NonWorkingTimeModel)
+
+            'bounds need to be defined for this
+            VenueNonWorkingTimeList = _
+                ActivityPlanViewModelCollection.NonWorkingTimeViewModelCollection.GetVenueNonWorkingTimeListForDay(ActivityPlanViewModel.VenueID, AmendedDiaryViewModel.ProjStart.DayOfWeek)
+
+
+            'the venue also cans have sub entries e.g. fixtures
+            Dim VenueSubNonWorkingTimeList As List(Of NonWorkingTimeModel)
+
+            'bounds need to be defined for this
+            VenueSubNonWorkingTimeList = _
+                ActivityPlanViewModelCollection.NonWorkingTimeViewModelCollection.GetVenueSubNonWorkingTimeListForDay(ActivityPlanViewModel.VenueID, AmendedDiaryViewModel.ProjStart.DayOfWeek)
+
+
+            'We also need to load in the teacher NWT
+            'may need to be refactored to try and fit into the activity level scope
+            LoadTeacherNonWorkingTimeModelList(ActivityPlanYear) ' Conditional Call to check list is populated and call in need of update is made internally
+
+
+            'before we update create new diaries
+            'make sure to get rid of the old ones
+            'First up we need to clear out currently persisted diaries based on the diary end datetime
+            'this stops duplication the follows here..
+            Dim ReplyContext As ServerReplyContext = Await PurgeDiaryItemsAsync()
+
+            ' If the purge fails, nothing after it runs, so no new diaries are created on top
+            ' of entries that were not removed.
+            If ReplyContext.Success = False Then
+
+                Return ReplyContext
+
+            End If
+
+
+            'we need to clear out the schedule cache before we go and reload/recache it
+            ResetScheduleCache()
+
+
+            'stops the projected times getting carried over when you create a 2nd diary on creation of a new activity #2745
+            SetProjectedDiaryCache(Pupil)
+
+            'load the schedule into the cache....
+            'this will also default all the parts up we can generate the new diaries
+            Await GetPupilScheduleAppliesAfterYearStartAsync(Pupil, If(Schedule?.PreferAlternateTimeTable, False))
+
+            'VERY IMPORTANT... make sure you update all aspects of the diary & get the pupil ready.. Note: Pupil remains open through the session
+            'make sure we use that object to blend / merge the existing time table
+            'the tod hours update will notify the window, which will segway into update the proj times on recurrence.. hence we need the 'CACHE object to resync every time we loop.
+            'so first things first... flush the cache object
+            'and repopuldate
+            ResetScheduleCache()
+
+            'UPDATE THE ACTIVITY SCHEDULE CACHE WITH THE CURRENT DIARY OBJECTS SCHEDULE... 
+            'WITHOUT THIS THERE CAN BE PROBLEMS LOADING RAW STATE
+            'IN CERTAIN IRRECONCILABLE CIRCUMSTANCES... TD CREATION AFTER CHANGING THE START TIME ON A STARTDATE WITH XLUDSTART APPLIED(DAY BEFORE TERM START)
+            ActivityPlanViewModelCollection.ActivityInstanceScheduleLookupList.StoreActivityInstanceSchedule(AmendedDiaryViewModel.Pupil?.EntityGuid, AmendedDiaryViewModel.ItemModel.ActivityPlanYear, AmendedDiaryViewModel.ItemModel.DiaryID, AmendedDiaryViewModel.ScheduleViewModel?.ScheduleDisplayPropertiesWrapper)
+
+            'get the activity diaries base object
+            GetActivityDiaries()
+
+            'now recreate each one of the entries from the changeover date
+            Return Await RecreateDiaryEntries(False, AmendedDiaryViewModel.ProjStart, True, ActivityNonWorkingTimeList.ToArray, VenueNonWorkingTimeList.ToArray, EndBoundDateTime:=ActivityPlanViewModel.EndDate, VenueSubNonWorkingTimeDateList:=VenueSubNonWorkingTimeList.ToArray)
+
+        End With
+
+
     End Function
 
     ''' <summary>
-    ''' Sets each term's cost to the sum of the costs of this plan year's sessions within that
-    ''' term's dates, counting the same entries as the term summary (the venue's, or the
-    ''' organisation's when the plan has no venue; make-up entries left out).
+    ''' Recalculates rate charges for the pupil's diary instance through the proxy. All charge
+    ''' types are switched on and every duration total starts at zero before the call.
     ''' </summary>
     Public Async Function RecalculateCostAsync() As Threading.Tasks.Task(Of ServerReplyContext)
-        Dim ReplyContext = Await LoadDiaryAsync()
-        If ReplyContext.Success = False Then Return ReplyContext
 
-        Dim SessionList = (From x In ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList
-                           Where x.ActivityPlanYear = Me.ActivityPlanYear AndAlso x.MakeUp = False AndAlso x.StartDateTime IsNot Nothing AndAlso
-                                 If(ActivityPlanViewModel.VenueID Is Nothing, x.ContactCategory = 32, x.Owner = ActivityPlanViewModel.VenueID)).ToList
-        Dim TermCost = Function(Term As LKAcademicYearTermViewModel) If(Term Is Nothing, 0D,
-                           SessionList.Where(Function(x) x.StartDateTime.Value.Date >= Term.FromDate.Date AndAlso x.StartDateTime.Value.Date <= Term.ToDate.Date).Sum(Function(x) x.Cost))
 
-        Term1Cost = TermCost(LKAcademicYearTerm1ViewModel)
-        Term2Cost = TermCost(LKAcademicYearTerm2ViewModel)
-        Term3Cost = TermCost(LKAcademicYearTerm3ViewModel)
-        Term4Cost = TermCost(LKAcademicYearTerm4ViewModel)
-        Term5Cost = TermCost(LKAcademicYearTerm5ViewModel)
-        Term6Cost = TermCost(LKAcademicYearTerm6ViewModel)
-        RaisePropertyChanged("TotalCost")
+        ' The proxy is disposed on every exit from this block, including the early return on
+        ' failure.
+        Using ACProxy As New ActivityRateChargeProxy
+
+            'only recalculate if we have a venue
+
+            Dim CalcOverheadCharge As Boolean = True
+
+            Dim CalcExtraCharge As Boolean = True
+
+            Dim CalcFreeTimeCharge As Boolean = True
+
+            Dim CalcSLACharge As Boolean = True
+
+            Dim CalcInsetAndTravel As Boolean = True
+
+
+            ' These totals start at zero and go to the proxy together with the flags above.
+            Dim PupilSlaTotal As Decimal = 0
+
+            Dim TotalMinutesClocked As Decimal = 0
+
+            Dim FreeTimeDuration As Decimal = 0
+
+
+            Dim LearningHours As Decimal = 0
+
+            Dim SelfDirectedHours As Decimal = 0
+
+            Dim TotalPupilHours As Decimal = 0
+
+            Dim TotalSessionHours As Decimal = 0
+
+            Dim InsetDuration As Decimal = 0
+
+            Dim TravelDuration As Decimal = 0
+
+
+            'get activity sessions which have zero for pupil time rate charge -if so these can be marked as JIF sessions
+            For Each DiaryViewModel As DiaryViewModel In PupilDiaryViewModelDictionary(DiaryInfo.Pupil)?.DiaryViewModelList
+
+                ' Entries without a view model or diary model are skipped rather than given a
+                ' rate charge.
+                If DiaryViewModel?.ItemModel Is Nothing Then Continue For
+
+                ' A diary with no rate charge takes the default standard charge and is flagged
+                ' so the change is sent at its next sync.
+                If DiaryViewModel.ItemModel.ActivityRateChargeGuid Is Nothing Then
+
+                    'if we update all the guids to assume a standard template we dont need to worry about this if JIF charging is 0
+                    DiaryViewModel.ItemModel.ActivityRateChargeGuid = ActivityRateChargeViewModelCollection.DefaultStandardActivityRateChargeViewModel.ID
+
+                    'Flag it as required an update....
+                    'Next time it syncs it will push itself up to date
+                    DiaryViewModel.ItemModel.ModelUpdateRequired = True
+
+
+                End If
+
+            Next
+
+            'under scope #5902 we need to default the pupil charge rate
+            'we should reset the JIF SLA to 0
+            ActivityRateChargeSetModel.PaySLARateCharge = 0
+
+            'Now reset the activity rate charges on the model for this diary instance for the pupil and calculate VAT
+            Dim ReplyContext As ServerLKModelListReplyContext(Of LKActivityRateChargeModel) = _
+                Await ACProxy.UpdateDiaryInstanceActivityRateChargeModelListAsync(CalcExtraCharge, CalcOverheadCharge, CalcFreeTimeCharge, CalcSLACharge, CalcInsetAndTravel, PupilSlaTotal, TotalMinutesClocked, FreeTimeDuration, PupilDiaryViewModelDictionary(DiaryInfo.Pupil).DiaryModelList(), VatCalculatedAtRate, VatRateCharge, CurrencySymbol, ActivityPlanYear, ActivityRateChargeSetModel, LearningHours, SelfDirectedHours, TotalPupilHours, TotalSessionHours, InsetDuration, TravelDuration)
+
+
+            ' On failure the proxy's reply is returned unchanged. The default rate charge
+            ' guids and the zeroed SLA rate set above stay in place, but no rate charge
+            ' properties or stats are refreshed.
+            If ReplyContext.Success = False Then
+
+                Return ReplyContext
+
+            Else
+
+                'if we have a success then we need to accept the values returned in the context
+                'ensure the time array is populated
+                'we have the created diary entries DateModelList
+                'we now need to convert those entries from diary entries into dates
+                PopulateActivityRateChargeProperties(BuildDateModelListFromDiaryEntries(ActivityDiaryViewModel.DiaryModelList.FirstOrDefault))
+
+
+                'and flush out the teacher changes to the new costs
+                For Each DiaryTeacherViewModel As DiaryTeacherViewModel In ActivityPlanViewModelCollection.DiaryViewModelCollection.GetDiaryTeacherViewModelListForActivity(ActivityPlan)
+
+
+                    ' Each teacher's stats are recalculated against the new costs before the
+                    ' activity diary's own stats.
+                    DiaryTeacherViewModel.CalculateStats()
+
+
+                Next
+
+
+                ActivityDiaryViewModel.CalculateStats()
+
+
+            End If
+
+        End Using
+
+        'went okay
         Return New ServerReplyContext
+
+
     End Function
 
 

@@ -12,6 +12,11 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
     Implements IDragAndDropCollectionViewModel
 
     ''' <summary>
+    ''' The command a list's CommandParameterModel carries to reload the list.
+    ''' </summary>
+    Public Const RefreshCommand As String = "Refresh"
+
+    ''' <summary>
     ''' Event that gets fired when item is selected or unselected.
     ''' </summary>
     ''' <param name="sender"></param>
@@ -975,6 +980,20 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
 
     Public Overridable Async Function DropExecuteAsync(DropDetail As DropDetail) As Task
         Await Task.CompletedTask
+    End Function
+
+    ''' <summary>
+    ''' The drop command's work (DropExecuteAsync), as the drag-and-drop interface calls it.
+    ''' </summary>
+    Private Function IDragAndDropCollectionViewModel_DropExecuteAsync(DropDetail As DropDetail) As Task Implements IDragAndDropCollectionViewModel.DropExecuteAsync
+        Return DropExecuteAsync(DropDetail)
+    End Function
+
+    ''' <summary>
+    ''' A list holds no record of its own to load (its parent's record holds it).
+    ''' </summary>
+    Private Function IDragAndDropCollectionViewModel_EnsureItemLoadedAsync() As Task(Of ServerReplyContext) Implements IDragAndDropCollectionViewModel.EnsureItemLoadedAsync
+        Return Task.FromResult(New ServerReplyContext)
     End Function
 
     'A theory about dragging......

@@ -14,7 +14,8 @@ Imports Xunit
 ' started as winSplash does, the first sync fills the new cache and builds the menu, and then the
 ' console's own menu command opens a card, whose list, row choice and toolbar commands (the card's
 ' own MenuBarButtonCommand) work through the program's view models and proxies. The views are
-' stand-ins that only take their data context (WPF does not run here); questions are answered Yes.
+' stand-ins that only take their data context (WPF does not run here); questions are answered Yes
+' unless a step answers No.
 <Collection("LocalDatabase")>
 Public Class XperiosConsoleTests
     Implements IDisposable
@@ -127,20 +128,28 @@ Public Class XperiosConsoleTests
     End Function
 
     ''' <summary>
-    ''' Presses a heading and then its entry, as the menu's buttons do, and waits for the entry's
-    ''' list to hold Rows rows.
+    ''' Presses a heading and then its entry, as the menu's buttons do, and waits until the entry's
+    ''' list, which loads in the background, has selected its first row and loaded that row's card
+    ''' (it announces its filtered rows last); the list then holds Rows rows.
     ''' </summary>
     Private Async Function OpenFromMenuAsync(Of T As LKBaseViewModelCollection)(Console As ConsoleViewModel, Heading As String, Entry As String, Rows As Integer) As Task(Of T)
         Dim Press = CType(Console.MenuBarButtonCommand, Action(Of Object))
+        Dim Loaded As New TaskCompletionSource(Of T)
+        ' The list's view is set after the list and before its load starts.
+        Dim Shown As ComponentModel.PropertyChangedEventHandler =
+            Sub(Sender, e)
+                Dim Opened = TryCast(Console.DisplayContainerViewModel.LKViewModelCollection, T)
+                If e.PropertyName = NameOf(Console.LKDisplayView) AndAlso Opened IsNot Nothing Then AddHandler Opened.PropertyChanged, Sub(s, a) If a.PropertyName = "VMFilteredLK" Then Loaded.TrySetResult(Opened)
+            End Sub
+        AddHandler Console.PropertyChanged, Shown
         Press(Heading)
         Press(Entry)
-        Dim Deadline = Date.Now.AddSeconds(30)
-        Do
-            Dim Lookup As Object = TryCast(Console.DisplayContainerViewModel.LKViewModelCollection, T)
-            If Lookup IsNot Nothing AndAlso Lookup.VMLK IsNot Nothing AndAlso Lookup.VMLK.Count = Rows Then Return CType(Lookup, T)
-            Assert.True(Date.Now < Deadline, $"{Entry}'s list did not load: " & String.Join("; ", Platform.Errors))
-            Await Task.Delay(50)
-        Loop
+        Dim Finished = Await Task.WhenAny(Loaded.Task, Task.Delay(TimeSpan.FromSeconds(30)))
+        RemoveHandler Console.PropertyChanged, Shown
+        Assert.True(Finished Is Loaded.Task, $"{Entry}'s list did not load: " & String.Join("; ", Platform.Errors))
+        Dim Lookup As Object = Loaded.Task.Result
+        Assert.Equal(Rows, CInt(Lookup.VMLK.Count))
+        Return Loaded.Task.Result
     End Function
 
     ''' <summary>
@@ -205,6 +214,12 @@ Public Class XperiosConsoleTests
         ' Delete the row shown (the saved new one, which the list made current).
         Card = CType(Console.DisplayContainerViewModel.RecordCardViewModel, CreditReasonViewModel)
         Assert.Equal("Snow closure", Card.CreditReasonDsc)
+        ' Answering No to the delete question stores nothing and shows no error.
+        Platform.AnswerNo = True
+        Await ToolbarAsync(Card, "DeleteRecord")
+        Platform.AnswerNo = False
+        Assert.Equal({"Lesson cancelled by school", "Snow closure", "Teacher absent"}, Await StoredReasonsAsync())
+        Assert.Empty(Platform.Errors)
         Await ToolbarAsync(Card, "DeleteRecord")
         Assert.Equal({"Lesson cancelled by school", "Teacher absent"}, Await StoredReasonsAsync())
         Assert.Equal({"Lesson cancelled by school", "Teacher absent"}, Lookup.VMLK.Select(Function(x) x.CreditReasonDsc).OrderBy(Function(x) x).ToArray())
@@ -245,12 +260,13 @@ Public Class XperiosConsoleTests
 
     ''' <summary>
     ''' The platform's UI calls (030's PlatformHelper in the program): the data folder is the test's
-    ''' cache folder, error messages are kept, and every question is answered Yes.
+    ''' cache folder, error messages are kept, and every question is answered Yes (or No, while AnswerNo).
     ''' </summary>
     Private Class TestPlatform
         Inherits RealProxy
 
         Public DataFolder As String
+        Public AnswerNo As Boolean
         Public ReadOnly Errors As New List(Of String)
 
         Public Sub New()
@@ -269,7 +285,7 @@ Public Class XperiosConsoleTests
                     End SyncLock
                 Case NameOf(IPlatformHelper.DisplayMessage)
                 Case NameOf(IPlatformHelper.Question)
-                    Result = If(Method.ArgCount = 2, CObj(True), CObj(1))
+                    Result = If(Method.ArgCount = 2, CObj(Not AnswerNo), CObj(1))
                 Case NameOf(IPlatformHelper.QuestionAsync)
                     Result = If(Method.ArgCount = 2, CObj(Task.FromResult(True)), CObj(Task.FromResult(1)))
                 Case Else
