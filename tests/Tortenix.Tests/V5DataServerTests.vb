@@ -32,6 +32,7 @@ Public Class V5DataServerTests
     Private ReadOnly WasLive As Boolean = Tortenix.Core.BaseProxy.LiveConnection
     Private ReadOnly WasConsole As ConsoleViewModel = EnsembleViewModel.ConsoleViewModel
     Private ReadOnly WasDatabaseManager As DatabaseManagerViewModel = EnsembleViewModel.DatabaseManagerViewModel
+    Private Syncing As Task
 
     Public Sub New()
         Server = New StandInServer(Path.Combine(Folder, "server"))
@@ -132,7 +133,7 @@ Public Class V5DataServerTests
 
         Dim Built As New TaskCompletionSource(Of Boolean)
         AddHandler Console.PropertyChanged, Sub(Sender, e) If e.PropertyName = "HamburgerMenuItems" Then Built.TrySetResult(True)
-        Dim Syncing = Manager.ManageDatabaseSyncAsync()
+        Syncing = Manager.ManageDatabaseSyncAsync()
         Dim Finished = Await Task.WhenAny(Built.Task, Syncing, Task.Delay(TimeSpan.FromSeconds(90)))
         Assert.True(Finished Is Built.Task, "The menu was not built: " & Console.CurrentProcess & " | " & String.Join("; ", Platform.Errors.Concat(Console.ListNotifications.Select(Function(n) n.NotificationDsc))))
         Return Manager
@@ -171,7 +172,10 @@ Public Class V5DataServerTests
     <Fact>
     Public Async Function DepartmentOpenedFromTheConsolesMenuIsSavedWithTheToolbar() As Task
         Dim Manager = Await FirstStartAsync()
+        ' The sync's first pass ends and its loop stops before the user works, as the local
+        ' database's one connection is not shared across threads.
         Manager.AbortWorkerProcesses = True
+        Await Syncing
         Dim Console = EnsembleViewModel.ConsoleViewModel
         Dim MenuButton = Console.MenuBarButtonCommand
 
