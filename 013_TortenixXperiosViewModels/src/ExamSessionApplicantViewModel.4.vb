@@ -317,13 +317,13 @@ Partial Public Class ExamSessionApplicantViewModel
     Me.InitialiseViewModel()
   End Sub
   ''' <summary>
-  ''' Loads only when HasValidItem is False; otherwise it returns an empty reply without a server
-  ''' call. The load is this view model's own, by the applicant's key: ItemModel is not held yet,
-  ''' and the parent collection's GetItemAsync would put a new view model in place of its list.
+  ''' Loads through the parent collection only when HasValidItem is False; otherwise it returns an
+  ''' empty reply without a server call. The key read is the one the view model holds (ItemKey):
+  ''' without a record there is no ItemModel to read it from.
   ''' </summary>
   Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
     If Me.HasValidItem = False Then
-      Return Await Me.GetItemAsync(Me.ExamSessionApplicant)
+      Return Await Me.ParentCollection.GetItemAsync(Me.ItemKey)
     Else
       Return New ServerReplyContext()
     End If
@@ -338,40 +338,25 @@ Partial Public Class ExamSessionApplicantViewModel
     End Get
   End Property
 
+  ''' <summary>
+  ''' ItemModel (when one is held) is reset before the parent collection fetches by the key the
+  ''' view model holds; the mask is passed on unchanged and is 0 by default.
+  ''' </summary>
   Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-    Return Await GetItemAsync(ExamSessionApplicant, IncludeDependantsMask)
+    Me.ItemModel?.Reset()
+    Return Await Me.ParentCollection.GetItemAsync(Me.ItemKey, IncludeDependantsMask)
   End Function
 
   ''' <summary>
-  ''' A successful reply with no model becomes a not-found failure.
+  ''' Sets the ID, then uses the other overload, which resets ItemModel and fetches.
   ''' </summary>
   Public Overrides Async Function GetItemAsync(ByVal ID As System.Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
-    Me.IncludeDependantsMask = IncludeDependantsMask
-    If Not Await UpdateRequiredAsync() Then
-      Return New ServerReplyContext()
-    End If
-    If ParentCollection Is Nothing Then
-      LookupsLoaded = Await LoadLookupsAsync()
-    End If
-    BeforeGetItem()
-    Dim applicantReply As ServerModelReplyContext(Of ExamSessionApplicantModel) = Await New ExamSessionApplicantProxy(UseMaster, False).GetExamSessionApplicantModelAsync(ID)
-    If applicantReply.Success Then
-      If applicantReply.Model Is Nothing Then
-        applicantReply.ResultInformation = ""
-        applicantReply.Success = False
-        applicantReply.ErrorContext = New ErrorContext(String.Format("ExamSessionApplicant with ID {0} not found", ID))
-        Return applicantReply.ToServerReplyContext()
-      End If
-      ItemModel = applicantReply.Model
-      Await LoadLinkedTablesAsync()
-      Await AfterGetItemAsync()
-      Modified = False
-    End If
-    Return applicantReply.ToServerReplyContext()
+    Me.ID = ID
+    Return Await Me.GetItemAsync(IncludeDependantsMask)
   End Function
 
   Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
-    Return Await LoadLinkedTablesAsync()
+    Return Await MyBase.GetLinkedTablesAsync()
   End Function
 
   ''' <summary>
@@ -383,34 +368,15 @@ Partial Public Class ExamSessionApplicantViewModel
   End Function
 
   ''' <summary>
-  ''' Each step runs only if the one before it succeeded. Modified is cleared and the lookup copy
-  ''' is refreshed only after the save and the after-update code both succeed.
+  ''' Saving goes through the parent collection with this item's model, so ParentCollection must be
+  ''' set.
   ''' </summary>
   Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
-    Dim reply As ServerReplyContext = Await Me.BeforeUpdateUserCodeAsync()
-    If reply.Success Then
-      Dim proxy As New ExamSessionApplicantProxy(Me.UseMaster, False)
-      reply = Await proxy.UpdateExamSessionApplicantModelAsync(Me.ItemModel)
-      If reply.Success Then
-        reply = Await Me.AfterUpdateUserCodeAsync()
-      End If
-      If reply.Success Then
-        Me.Modified = False
-        Await Me.UpdateLKDataAsync(proxy)
-      End If
-    End If
-    Return reply
+    Return Await Me.ParentCollection.SaveDataAsync(Me.ItemModel)
   End Function
 
-  ''' <summary>
-  ''' Pushes the saved applicant into the lookup store, or removes it from there.
-  ''' </summary>
   Public Async Function UpdateLKDataAsync(ExamSessionApplicantProxy As ExamSessionApplicantProxy) As Task
-    If Me.ItemModel.WasAddedOrModified() Then
-      Await ExamSessionApplicantProxy.UpdateExamSessionApplicantToSyncAsync(True, Me.ItemModel)
-    ElseIf Me.ItemModel.WasDeleted() Then
-      Await ExamSessionApplicantProxy.DeleteExamSessionApplicantToSyncAsync(True, ExamSessionApplicant)
-    End If
+    Await MyBase.UpdateLKDataAsync(ExamSessionApplicantProxy)
   End Function
 
   ''' <summary>
@@ -604,15 +570,20 @@ Partial Public Class ExamSessionApplicantViewModel
 #End Region
 #Region "Booker specific code"
   ''' <summary>
-  ''' Reads the booker's contact by key, as the other lookups do, when the held one is missing or
-  ''' belongs to another booker.
+  ''' Returns without loading when there is no booker lookup or its code has no value. Otherwise it
+  ''' loads the first Booker_ContactLK entry of the lookup view model by the booker's contact ID,
+  ''' and only when that entry has no valid item. It needs LKExamSessionApplicantViewModel. The
+  ''' booker's contact is read from its field, as the property's getter starts a load of its own.
   ''' </summary>
   Public Async Function EnsureBooker_ContactLKLoadedAsync() As Task
-    If Not Booker.HasValue Then Exit Function
-    If Me.Booker_ContactLK Is Nothing OrElse Me.Booker_ContactLK.ID <> Booker.Value Then
-      Dim Reply = Await New ContactProxy(UseMaster).ContactLookupItemAsync(Booker.Value)
-      If Reply.Success Then Me.Booker_ContactLK = New LKContactViewModel With {.LKContactModel = Reply.Model}
+    Dim ContactLK As LKContactViewModel = Me.m_Booker_ContactLK
+    If ContactLK Is Nothing OrElse ContactLK.CodeHasValue = False Then
+      Return
     End If
+    If Me.LKExamSessionApplicantViewModel.Booker_ContactLK(0).HasValidItem = False Then
+      Await Me.LKExamSessionApplicantViewModel.Booker_ContactLK(0).GetLookupItemAsync(ContactLK.CodeModel.ID)
+    End If
+
   End Function
 
   <VSEditor("tblContact", "ContactName", MaxLength:=100)>

@@ -241,4 +241,11 @@ Public Class ExamSessionApplicantModel
         Return r
     End Function
 
+    ''' <summary>
+    ''' Readies the record to be read again: nothing of it counts as changed any longer.
+    ''' </summary>
+    Public Sub Reset()
+        SetInitialState()
+    End Sub
+
 End Class

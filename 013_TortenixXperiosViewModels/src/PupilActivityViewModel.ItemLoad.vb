@@ -1,0 +1,30 @@
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+
+''' <summary>
+''' What an activity's own load and save call as their base (ExamSessionApplicantViewModel.4).
+''' </summary>
+Partial Public MustInherit Class PupilActivityViewModel
+
+    ''' <summary>
+    ''' The activity's linked tables loaded (LoadLinkedTablesAsync).
+    ''' </summary>
+    Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
+        Return Await LoadLinkedTablesAsync()
+    End Function
+
+    ''' <summary>
+    ''' After a save, the exam session applicant's copy in the local lookup store is written again,
+    ''' or removed when the record was deleted.
+    ''' </summary>
+    Protected Async Function UpdateLKDataAsync(ExamSessionApplicantProxy As ExamSessionApplicantProxy) As Task
+        Dim Model As ExamSessionApplicantModel = ItemModelBase
+        If Model.WasAddedOrModified() Then
+            Await ExamSessionApplicantProxy.UpdateExamSessionApplicantToSyncAsync(True, Model)
+        ElseIf Model.WasDeleted() Then
+            Await ExamSessionApplicantProxy.DeleteExamSessionApplicantToSyncAsync(True, Model.ExamSessionApplicant)
+        End If
+    End Function
+
+End Class
