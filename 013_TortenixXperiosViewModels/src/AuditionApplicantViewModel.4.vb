@@ -168,14 +168,11 @@ Partial Public Class AuditionApplicantViewModel
         Return ServerReply
     End Function
     ''' <summary>
-    ''' Pushes the saved applicant into the lookup store, or removes it from there.
+    ''' No Await is used, so the update runs synchronously and the returned task has already
+    ''' completed when the call returns.
     ''' </summary>
     Public Async Function UpdateLKDataAsync(AuditionApplicantProxy As AuditionApplicantProxy) As Task
-        If Me.ItemModel.WasAddedOrModified() Then
-            Await AuditionApplicantProxy.UpdateAuditionApplicantToSyncAsync(True, Me.ItemModel)
-        ElseIf Me.ItemModel.WasDeleted() Then
-            Await AuditionApplicantProxy.DeleteAuditionApplicantToSyncAsync(True, AuditionApplicant)
-        End If
+        LKViewModel.UpdateViewModelData(AuditionApplicantProxy)
     End Function
 
     ''' <summary>

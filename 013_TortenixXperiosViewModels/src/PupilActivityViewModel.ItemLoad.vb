@@ -28,3 +28,45 @@ Partial Public MustInherit Class PupilActivityViewModel
     End Function
 
 End Class
+
+Partial Public MustInherit Class PupilActivityViewModel
+
+    ''' <summary>
+    ''' The kinds an activity's ActivityType names (PupilActivityType.Id). EventTemplate is
+    ''' an event template's kind, which no activity type of this program names.
+    ''' </summary>
+    Public Enum PupilActivityTypeEnum
+        None
+        Audition
+        [Event]
+        Exam
+        Study
+        Membership
+        ResourceHire
+        Teaching
+        EventTemplate
+    End Enum
+
+End Class
+
+''' <summary>
+''' An activity's type: the name PupilActivityViewModel.ActivityType gives, and the kind that name
+''' stands for (Id; None for a name of no kind).
+''' </summary>
+Public Class PupilActivityType
+
+    Public ReadOnly Property Name As String
+
+    Public Sub New(Name As String)
+        Me.Name = Name
+    End Sub
+
+    Public ReadOnly Property Id As PupilActivityViewModel.PupilActivityTypeEnum
+        Get
+            Dim Kind As PupilActivityViewModel.PupilActivityTypeEnum
+            [Enum].TryParse(If(Name, "").Replace(" ", ""), Kind)
+            Return Kind
+        End Get
+    End Property
+
+End Class

@@ -28,6 +28,23 @@ Public Class ServerReplyContext
     End Sub
 
     ''' <summary>
+    ''' A reply that reports the given outcome and carries an entity (ReplyEntity): the record read,
+    ''' or the view model a load filled.
+    ''' </summary>
+    Public Sub New(Success As Boolean, ResultInformation As String, ReplyEntity As Object)
+        Me.New(Success)
+        Me.ResultInformation = ResultInformation
+        Me.ReplyEntity = ReplyEntity
+    End Sub
+
+    ''' <summary>
+    ''' The entity the reply carries (Nothing when none): the record read, or the view model a load
+    ''' filled. It is not sent.
+    ''' </summary>
+    <IgnoreDataMember, System.Text.Json.Serialization.JsonIgnore>
+    Public Property ReplyEntity As Object
+
+    ''' <summary>
     ''' A reply that reports the given message's outcome (Class_ActionSuccessful: success).
     ''' </summary>
     Public Sub New(Message As ServerReplyMessage)

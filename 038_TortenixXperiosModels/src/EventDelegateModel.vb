@@ -173,4 +173,26 @@ Public Class EventDelegateModel
         Public Const UploadEvidence As String = "U"
         Public Const Waiting As String = "W"
     End Class
+    ''' <summary>
+    ''' The proxy the record was last sent through (EventDelegateViewModel.3 UpdateLKDataAsync), which
+    ''' sends it again. It is not part of the record's data.
+    ''' </summary>
+    <IgnoreDataMember, System.Text.Json.Serialization.JsonIgnore>
+    Public Property EventDelegateProxy As Object
+
+    ''' <summary>
+    ''' After a load: nothing of the record counts as changed, nor as last changed.
+    ''' </summary>
+    Public Sub ClearModified()
+        SetInitialState()
+    End Sub
+
+    ''' <summary>
+    ''' A Modified record becomes Unchanged; Added stays Added and Deleted stays Deleted (the
+    ''' reverse of MarkAsModified).
+    ''' </summary>
+    Public Sub MarkAsUnmodified()
+        If ObjectState = DataEnums.ObjectStateEnum.Modified Then ObjectState = DataEnums.ObjectStateEnum.Unchanged
+    End Sub
+
 End Class
