@@ -335,8 +335,9 @@ Public Class LedgerAndSLATests
 
         Dim PlanShown = Plans.VmList.Single(Function(x) x.ActivityPlan = Plan.ActivityPlan)
         Dim Deadline = Date.Now.AddSeconds(30)
-        Do Until PlanShown.ActivityPlanDetailViewModel.ActivityPlanAgreementViewModel.BookingViewModelCollection IsNot Nothing
-            Assert.True(Date.Now < Deadline, "The SLA's bookings were not loaded: " & String.Join(" | ", Platform.Errors))
+        ' The bookings are listed first and tagged after, both in the background.
+        Do Until If(PlanShown.ActivityPlanDetailViewModel.ActivityPlanAgreementViewModel.BookingViewModelCollection?.Any(Function(x) x.SLA <> Guid.Empty AndAlso Not String.IsNullOrEmpty(x.SetupTypeCode)), False)
+            Assert.True(Date.Now < Deadline, "The SLA's bookings were not loaded and tagged: " & String.Join(" | ", Platform.Errors))
             Await Task.Delay(50)
         Loop
         Dim Listed = Assert.Single(PlanShown.ActivityPlanDetailViewModel.ActivityPlanAgreementViewModel.BookingViewModelCollection)
