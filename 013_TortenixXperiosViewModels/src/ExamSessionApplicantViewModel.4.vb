@@ -572,11 +572,10 @@ Partial Public Class ExamSessionApplicantViewModel
   ''' <summary>
   ''' Returns without loading when there is no booker lookup or its code has no value. Otherwise it
   ''' loads the first Booker_ContactLK entry of the lookup view model by the booker's contact ID,
-  ''' and only when that entry has no valid item. It needs LKExamSessionApplicantViewModel. The
-  ''' booker's contact is read from its field, as the property's getter starts a load of its own.
+  ''' and only when that entry has no valid item. It needs LKExamSessionApplicantViewModel.
   ''' </summary>
   Public Async Function EnsureBooker_ContactLKLoadedAsync() As Task
-    Dim ContactLK As LKContactViewModel = Me.m_Booker_ContactLK
+    Dim ContactLK As LKContactViewModel = Me.Booker_ContactLK
     If ContactLK Is Nothing OrElse ContactLK.CodeHasValue = False Then
       Return
     End If

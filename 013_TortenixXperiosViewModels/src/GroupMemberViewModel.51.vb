@@ -11,7 +11,41 @@ Partial Public Class GroupMemberViewModel
 
 #Region "Update"
 
+    ''' <summary>
+    ''' Updates the item on the server
+    ''' </summary>
+    Protected Overrides Async Function UpdateAsync() As Task(Of ServerReplyContext)
 
+        ' A failing before-hook stops the update before any server call is made.
+        Dim updateReply As ServerReplyContext = Await Me.BeforeUpdateUserCodeAsync()
+        If Not (updateReply.Success) Then
+            Return updateReply
+        End If
+
+        Dim GroupMemberProxy As New GroupMemberProxy(Me.UseMaster, False)
+
+        updateReply = Await GroupMemberProxy.UpdateGroupMemberModelAsync(Me.ItemModel)
+        If Not (updateReply.Success) Then
+            Return updateReply
+        End If
+
+        ' The server has already saved the membership by this point, so a failing after-hook
+        ' returns its reply with the change stored but Modified still True.
+        updateReply = Await Me.AfterUpdateUserCodeAsync()
+        If Not (updateReply.Success) Then
+            Return updateReply
+        End If
+
+        ' Modified is cleared only after the before-hook, the server update and the after-hook
+        ' have all succeeded. Any earlier failure returns with the item still marked as changed.
+        Me.Modified = False
+        ' This reuses the proxy that performed the update. It runs after Modified is cleared, and
+        ' its outcome does not change the reply returned below.
+        Await Me.UpdateLKDataAsync(GroupMemberProxy)
+
+        Return updateReply
+
+    End Function
 
 #End Region
 

@@ -18,11 +18,5 @@ Partial Public Class GroupMemberViewModel
         Dim DataProxy As GroupMemberProxy = CType(ItemModel.DataProxy, GroupMemberProxy)
         Return Await DataProxy.GetItemAsync(ID, IncludeDependantsMask)
     End Function
-    Public Async Function UpdateLKDataAsync(GroupMemberProxy As GroupMemberProxy) As Task
-        ' LKViewModel must already hold an LKGroupMemberModel as its Model, as InitLookupViewModel
-        ' arranges. Otherwise the cast or the member access fails.
-        Dim LK As LKGroupMemberModel = CType(LKViewModel.Model, LKGroupMemberModel)
-        Await LK.SetPupilActivityProxyPropertiesAsync(GroupMemberProxy)
-    End Function
 
 End Class

@@ -240,6 +240,13 @@ Partial Public Class GroupMemberViewModel
         Return SerReply
     End Function
 
+    Public Async Function UpdateLKDataAsync(GroupMemberProxy As GroupMemberProxy) As Task
+        ' LKViewModel must already hold an LKGroupMemberModel as its Model, as InitLookupViewModel
+        ' arranges. Otherwise the cast or the member access fails.
+        Dim LK As LKGroupMemberModel = CType(LKViewModel.Model, LKGroupMemberModel)
+        Await LK.SetPupilActivityProxyPropertiesAsync(GroupMemberProxy)
+    End Function
+
 #Region "Lookups"
 
     ''' <summary>

@@ -672,7 +672,7 @@ Partial Public Class HireViewModel
                                              ' This is raised only after the write lock is
                                              ' released, so listeners that read the lookup back do
                                              ' not run while the lock is still held.
-                                             Me.RaisePropertyChanged("Term5InvoiceLineID_DLInvoiceLineLK")
+                                             Me.OnPropertyChanged("Term5InvoiceLineID_DLInvoiceLineLK")
                                          End Function, 20000, "", XperiosLanguage.GetLanguageString("_BackgroundLoad", "Loading..."))
     End Function
 
@@ -699,6 +699,13 @@ Partial Public Class HireViewModel
             If Screen IsNot Nothing Then Screen.EndScreenUpdate()
         End Try
     End Function
+
+    ''' <summary>
+    ''' Announces a change of the property PropertyName to the screens bound to this hire.
+    ''' </summary>
+    Protected Overloads Sub OnPropertyChanged(PropertyName As String)
+        Me.RaisePropertyChanged(PropertyName)
+    End Sub
 
     ''' <summary>
     ''' The write lock over this hire's loaded lookups. It has no thread affinity, so a load that

@@ -25,4 +25,21 @@ Public Module LKViewModelDataExtensions
                  End Function).GetAwaiter().GetResult()
     End Sub
 
+    ''' <summary>
+    ''' After a save through GroupMemberProxy: the membership read back through it, and its
+    ''' pupil-activity values (those the lookup row shares with the record) set on the lookup row.
+    ''' Nothing is set when the read fails.
+    ''' </summary>
+    <Extension>
+    Public Async Function SetPupilActivityProxyPropertiesAsync(LK As LKGroupMemberModel, GroupMemberProxy As GroupMemberProxy) As Task
+        Dim Reply = Await GroupMemberProxy.GetGroupMemberModelAsync(LK.GroupMemberID)
+        If Not Reply.Success OrElse Reply.Model Is Nothing Then Return
+        Dim Sources = GetType(GroupMemberModel).GetProperties()
+        For Each Target In GetType(LKPupilActivityModel).GetProperties()
+            If Not Target.CanWrite OrElse Target.GetIndexParameters().Length > 0 Then Continue For
+            Dim Source = Sources.FirstOrDefault(Function(P) P.Name = Target.Name AndAlso P.CanRead AndAlso P.GetIndexParameters().Length = 0)
+            If Source IsNot Nothing AndAlso Target.PropertyType.IsAssignableFrom(Source.PropertyType) Then Target.SetValue(LK, Source.GetValue(Reply.Model))
+        Next
+    End Function
+
 End Module

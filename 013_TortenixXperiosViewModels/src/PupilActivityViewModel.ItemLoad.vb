@@ -27,6 +27,21 @@ Partial Public MustInherit Class PupilActivityViewModel
         End If
     End Function
 
+    ''' <summary>
+    ''' An activity's save: its kind's UpdateAsync (before-update code, the proxy save, after-update
+    ''' code), as GroupMemberViewModel.51 and StudyMemberViewModel.15 hold it.
+    ''' </summary>
+    Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
+        Return Await UpdateAsync()
+    End Function
+
+    ''' <summary>
+    ''' The update of an activity whose kind holds none: the base's save.
+    ''' </summary>
+    Protected Overridable Async Function UpdateAsync() As Task(Of ServerReplyContext)
+        Return Await MyBase.SaveDataAsync()
+    End Function
+
 End Class
 
 Partial Public MustInherit Class PupilActivityViewModel

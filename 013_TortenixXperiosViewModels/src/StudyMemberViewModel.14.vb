@@ -75,39 +75,6 @@ Partial Public Class StudyMemberViewModel
 	End Function
 
 
-	Public Overrides Async Function GetItemAsync(studyMemberId As Guid, Optional dependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-		Me.IncludeDependantsMask = dependantsMask
-		' Returns without reloading when no update is required.
-		If Not Await UpdateRequiredAsync() Then
-			Return New ServerReplyContext
-		End If
-
-		' Lookups are loaded here only when there is no parent collection.
-		If Me.ParentCollection Is Nothing Then
-			Me.LookupsLoaded = Await LoadLookupsAsync()
-		End If
-
-		BeforeGetItem()
-		Dim serverReply As ServerModelReplyContext(Of StudyMemberModel) = Await New StudyMemberProxy(Me.UseMaster, False).GetStudyMemberModelAsync(studyMemberId)
-		If serverReply.Success Then
-			' A successful reply with no model is turned into a not-found failure.
-			If serverReply.Model Is Nothing Then
-				serverReply.ResultInformation = ""
-				serverReply.Success = False
-				serverReply.ErrorContext = New ErrorContext(String.Format("StudyMember with ID {0} not found", studyMemberId), "", "")
-				Return serverReply.ToServerReplyContext()
-			End If
-
-			Me.ItemModel = serverReply.Model
-			Await LoadLinkedTablesAsync()
-			Await AfterGetItemAsync()
-			' Cleared after the load hooks, so anything they set is not kept as an unsaved
-			' change.
-			Me.Modified = False
-		End If
-
-		Return serverReply.ToServerReplyContext()
-	End Function
 
 
 End Class

@@ -19,7 +19,7 @@ Partial Public Class StudyMemberViewModel
 #Region "Create,Update,Delete"
 
 
-    Protected Async Function UpdateAsync() As Task(Of ServerReplyContext)
+    Protected Overrides Async Function UpdateAsync() As Task(Of ServerReplyContext)
 
         ' A reply whose Success is false stops the update before anything is sent to the proxy.
         Dim result = Await BeforeUpdateUserCodeAsync()

@@ -10,6 +10,45 @@ Partial Public Class StudyMemberViewModel
     Public Overrides Async Function GetItemAsync(Optional DependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         Return Await Me.GetItemAsync(Me.StudyMember, DependantsMask)
     End Function
+    Public Overrides Async Function GetItemAsync(StudyMember As Guid, Optional DependantsMask As Integer = 0) As Task(Of ServerReplyContext)
+        Dim StudyMemberReply As ServerModelReplyContext(Of StudyMemberModel)
+
+        Me.IncludeDependantsMask = DependantsMask
+        ' When no update is required, nothing is loaded and an empty reply is returned.
+        If Await Me.UpdateRequiredAsync() = True Then
+            ' Lookups are loaded here only for a stand-alone item; an item with a
+            ' ParentCollection skips this.
+            If Me.ParentCollection Is Nothing Then Me.LookupsLoaded = Await Me.LoadLookupsAsync()
+
+            Me.BeforeGetItem()
+
+            StudyMemberReply = Await New StudyMemberProxy(Me.UseMaster, False).GetStudyMemberModelAsync(StudyMember)
+            If StudyMemberReply.Success = True Then
+                ' The server can report success with no record, so that case is turned into a
+                ' failure carrying a not-found error, and ItemModel keeps its previous value.
+                If StudyMemberReply.Model Is Nothing Then
+                    StudyMemberReply.ResultInformation = ""
+                    StudyMemberReply.Success = False
+                    StudyMemberReply.ErrorContext = New ErrorContext($"StudyMember with ID {StudyMember} not found", "", "")
+
+                    Return StudyMemberReply.ToServerReplyContext()
+                Else
+                    Me.ItemModel = StudyMemberReply.Model
+                End If
+
+                Await Me.LoadLinkedTablesAsync()
+                Await Me.AfterGetItemAsync()
+
+                ' Cleared after the load and hooks so a freshly loaded record does not count
+                ' as changed.
+                MyBase.Modified = False
+            End If
+
+            Return StudyMemberReply.ToServerReplyContext()
+        Else
+            Return New ServerReplyContext()
+        End If
+    End Function
 
 
     Public Overrides Async Function AfterGetItemAsync() As Task(Of ServerReplyContext)

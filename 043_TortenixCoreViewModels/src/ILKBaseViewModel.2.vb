@@ -6,4 +6,9 @@ Partial Public Interface ILKBaseViewModel
 
     ReadOnly Property IsCurrent As Boolean 'Used to mark current lookup item
 
+    ''' <summary>
+    ''' The lookup row the view model shows (GroupMemberViewModel.6 UpdateLKDataAsync).
+    ''' </summary>
+    ReadOnly Property Model As ILKRowBaseModel
+
 End Interface

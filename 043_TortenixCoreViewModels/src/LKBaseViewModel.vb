@@ -30,6 +30,11 @@ Partial Public MustInherit Class LKBaseViewModel
 #Region "IViewModelProperties Implementation"
     Public MustOverride ReadOnly Property ID As Guid Implements ILKBaseViewModel.ID
     Public Property LKBaseModel As ILKRowBaseModel
+    Private ReadOnly Property ILKBaseViewModel_Model As ILKRowBaseModel Implements ILKBaseViewModel.Model
+        Get
+            Return LKBaseModel
+        End Get
+    End Property
     Public Property ModifyProperties As Boolean Implements ILKBaseViewModel.ModifyProperties
 
     Public Overridable Function GetAbbrv() As String
