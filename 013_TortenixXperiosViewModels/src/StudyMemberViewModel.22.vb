@@ -6,6 +6,21 @@ Imports Tortenix.Xperios.DataProxy
 Partial Public Class StudyMemberViewModel
     Implements ITaskPanelViewModel
 
+    Public Overloads Async Function GetItemAsync() As Task(Of ServerReplyContext)
+        Dim retVal As ServerReplyContext
+
+        ' Loads only when nothing is held yet, using dependants mask 0; an existing ItemModel
+        ' is kept and an empty reply is returned.
+        If Me.ItemModel Is Nothing Then
+            retVal = Await Me.GetItemAsync(0)
+        Else
+            retVal = New ServerReplyContext()
+        End If
+
+        Return retVal
+
+    End Function
+
 
     Public Overrides Async Function GetItemAsync(Optional DependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         Return Await Me.GetItemAsync(Me.StudyMember, DependantsMask)
