@@ -159,7 +159,7 @@ Partial Public Class ActivityPlanViewModel
             ' Both loads run at the same time. Neither waits for the other to finish.
             Dim replytm = Await Task.WhenAll(
                 ActivityPlanYearProxy.LoadDiaryRelationalDetailsWithViewModelAsync(Me),
-                Me.ManageLKModelsChangesAsync(DirectCast(reply, ServerLKModelListReplyContext(Of LKActivityPlanYearModel)).ModelList)
+                Me.ManageLKModelsChangesAsync(DirectCast(reply, ServerLKModelListReplyContext(Of LKActivityPlanYearModel)).ReplyList)
                 )
 
             ' Only the first failed reply from the two tasks is merged into the lookup reply.

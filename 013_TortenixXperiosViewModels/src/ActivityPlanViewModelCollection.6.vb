@@ -29,16 +29,16 @@ Partial Public Class ActivityPlanViewModelCollection
             Case "Withdrawal"
                 Await LoadListLookupsAsync(VMActivityPlanListLookupEnum.LeaveReason)
             Case "ApplicationSortName"
-                PupilActivityViewModelCollection.ApplicationSortOrder = PupilActivityViewModelCollection.ApplicationSortOrderEnum.ApplcationName
+                PupilActivityViewModelCollection.ApplicationSortOrder = ApplicationSortOrderEnum.ApplcationName
 
             Case "ApplicationSortDate"
-                PupilActivityViewModelCollection.ApplicationSortOrder = PupilActivityViewModelCollection.ApplicationSortOrderEnum.ApplicationDate
+                PupilActivityViewModelCollection.ApplicationSortOrder = ApplicationSortOrderEnum.ApplicationDate
 
             Case "ApplicationSortActivity"
-                PupilActivityViewModelCollection.ApplicationSortOrder = PupilActivityViewModelCollection.ApplicationSortOrderEnum.ApplicationActivity
+                PupilActivityViewModelCollection.ApplicationSortOrder = ApplicationSortOrderEnum.ApplicationActivity
 
             Case "ApplicationSortTeacher"
-                PupilActivityViewModelCollection.ApplicationSortOrder = PupilActivityViewModelCollection.ApplicationSortOrderEnum.ApplicationTeacher
+                PupilActivityViewModelCollection.ApplicationSortOrder = ApplicationSortOrderEnum.ApplicationTeacher
         End Select
 
         ' Every handled case returns a reply with True. Only commands that match no case here
@@ -72,7 +72,7 @@ Partial Public Class ActivityPlanViewModelCollection
                 ' gets the same two values. If the reload fails, nothing changes and
                 ' OptionsModified stays set.
                 Using db As New UserProxy
-                    Dim retUser = Await db.GetUserModelAsync(CurrentUserModel.UserID, 0, False)
+                    Dim retUser = Await db.GetUserModelAsync(CurrentUserModel.UserID)
                     If retUser.Success Then
                         CurrentUserModel.ScheduleViewMode = Me.ScheduleViewOption
                         CurrentUserModel.TimeslotInterval = Me.TimeslotIntervalOption
@@ -103,7 +103,7 @@ Partial Public Class ActivityPlanViewModelCollection
                         ' A teacher-owned schedule needs at least one contract with
                         ' StartedActivities = 0 before a new year entry is created.
                         If ScheduleOwnerType = ScheduleOwnerTypeEnum.Teacher AndAlso
-                            Me.AvailableTeacherContractLK.Where(Function(cn) Not cn.Archive).FirstOrDefault Is Nothing Then
+                            Me.AvailableTeacherContractLK.Where(Function(cn) cn.StartedActivities = 0).FirstOrDefault Is Nothing Then
 
                             DisplayMessage("Create Activity Plan", "Before creating a Teacher activity you must first define at least one Contract for this Teacher")
                             Return New CommandReplyContext(True)
@@ -146,7 +146,7 @@ Partial Public Class ActivityPlanViewModelCollection
                     'check if we need to create a new entry
                     If CurrentListViewModel.ActivityPlanYearViewModelCollection.CurrentListViewModel Is Nothing Then
                         If ScheduleOwnerType = ScheduleOwnerTypeEnum.Teacher AndAlso
-                            Me.AvailableTeacherContractLK.Where(Function(cn) Not cn.Archive).FirstOrDefault Is Nothing Then
+                            Me.AvailableTeacherContractLK.Where(Function(cn) cn.ActivityPlanTeacherContractList.Where(Function(pt) pt.ActivityPlanYearPlanTeacherModel.ActivityPlanYearID = If(CurrentListViewModel.ActivityPlanYearViewModelCollection.CurrentListViewModel?.ActivityPlanYear, Guid.Empty)).FirstOrDefault Is Nothing).FirstOrDefault Is Nothing Then
 
                             DisplayMessage("Create Activity Plan", "Before creating a Teacher activity you must first define at least one Contract for this Teacher")
                             Return New CommandReplyContext(True)
@@ -235,13 +235,13 @@ Partial Public Class ActivityPlanViewModelCollection
                         End If
 
                         ' Now check for diary items
-                        questionPupilResults = Await DiaryViewModelCollection.GetDiaryByActivityPlanYearLookupAsync(pa.ActivityPlanYear)
+                        questionPupilResults = Await DiaryViewModelCollection.GetDiaryByActivityPlanYearLookupAsync(pa.ActivityPlan, pa.ActivityPlanYear, CurrentListViewModel.VenueID)
 
                         If questionPupilResults.Success Then
-                            ' Only entries for this year that carry a task result block
+                            ' Only entries for this year that carry a FundingClaimID block
                             ' deletion. A made-up entry or one already in a processed pay
                             ' claim stops the command.
-                            For Each sb In DiaryViewModelCollection.VmList.Where(Function(dv) dv.ActivityPlanYear = pa.ActivityPlanYear AndAlso dv.TaskResult <> Guid.Empty)
+                            For Each sb In DiaryViewModelCollection.VmList.Where(Function(dv) dv.ServiceProvision_ActivityPlanYear_ActivityPlanYearID = pa.ActivityPlanYear AndAlso dv.FundingClaimID <> Guid.Empty)
                                 'ok these records are locked away as they are made up or what
                                 If sb.MadeUp Then
                                     DisplayMessage("Delete Activity", "This Activity has diary entries that have an assigned Task Result and a scheduled Makeup - Please remove these before deleting this activity")
@@ -391,7 +391,7 @@ Partial Public Class ActivityPlanViewModelCollection
                 End If
 
                 If ScheduleOwnerType = ScheduleOwnerTypeEnum.Teacher AndAlso
-                    AvailableTeacherContractLK.Where(Function(cn) cn.PrimaryContract).FirstOrDefault Is Nothing Then
+                    AvailableTeacherContractLK.Where(Function(cn) cn.IsPrimaryContract).FirstOrDefault Is Nothing Then
 
                     DisplayMessage("Create Activity Plan", "Before creating a Teacher activity you must first define at least one Primary Contract for this Teacher")
                     Return New CommandReplyContext(True)
@@ -407,7 +407,7 @@ Partial Public Class ActivityPlanViewModelCollection
                 'If the user changes a diary teacher there is also validation provided in the Diary Teacher VM
                 'However if the user clicks to remove a teacher, then the validation that removes duplicate teachers
                 'in the VM is not triggered. Thus the need here for further verification
-                If EditDiaryInfoViewModel.DiaryTeacherList.Select(Function(dt) dt.LKTeacherViewModel?.ID).Distinct.Count <> EditDiaryInfoViewModel.DiaryTeacherList.Count Then
+                If EditDiaryInfoViewModel.DiaryTeacherList.Select(Function(dt) dt.Teacher_WorkerID).Distinct.Count <> EditDiaryInfoViewModel.DiaryTeacherList.Count Then
                     DisplayErrorMessage("Create/Amend Activity Plan", "You have added a duplicate Teacher - please remove to continue", True)
                     Return New CommandReplyContext(True)
 

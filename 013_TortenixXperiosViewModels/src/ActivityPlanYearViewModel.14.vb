@@ -26,7 +26,7 @@ Partial Public Class ActivityPlanYearViewModel
 
 
         'start with the diaries associated with this activity plan year
-        Dim ReplyContext = Await ActivityPlanViewModelCollection.DiaryViewModelCollection.GetDiaryByActivityPlanYearLookupAsync(ActivityPlanYear)
+        Dim ReplyContext = Await ActivityPlanViewModelCollection.DiaryViewModelCollection.GetDiaryByActivityPlanYearLookupAsync(ActivityPlan, ActivityPlanYear, ActivityPlanViewModel.VenueID)
 
 
         ' On failure the lookup's own reply is passed back and none of the loaded flags below
@@ -177,7 +177,7 @@ Partial Public Class ActivityPlanYearViewModel
             'UPDATE THE ACTIVITY SCHEDULE CACHE WITH THE CURRENT DIARY OBJECTS SCHEDULE... 
             'WITHOUT THIS THERE CAN BE PROBLEMS LOADING RAW STATE
             'IN CERTAIN IRRECONCILABLE CIRCUMSTANCES... TD CREATION AFTER CHANGING THE START TIME ON A STARTDATE WITH XLUDSTART APPLIED(DAY BEFORE TERM START)
-            ActivityPlanViewModelCollection.ActivityInstanceScheduleLookupList.StoreActivityInstanceSchedule(AmendedDiaryViewModel.Pupil?.EntityGuid, AmendedDiaryViewModel.ItemModel.ActivityPlanYear, AmendedDiaryViewModel.ItemModel.DiaryID, AmendedDiaryViewModel.ScheduleViewModel?.ScheduleDisplayPropertiesWrapper)
+            ActivityPlanViewModelCollection.ActivityInstanceScheduleLookupList.StoreActivityInstanceSchedule(AmendedDiaryViewModel.Pupil?.EntityGuid, AmendedDiaryViewModel.DiaryModel.ActivityPlanYearDiaryInstanceOfID, AmendedDiaryViewModel.DiaryModel.EntityGuid, AmendedDiaryViewModel.ScheduleViewModel?.ScheduleDisplayPropertiesWrapper)
 
             'get the activity diaries base object
             GetActivityDiaries()
@@ -240,18 +240,18 @@ Partial Public Class ActivityPlanYearViewModel
 
                 ' Entries without a view model or diary model are skipped rather than given a
                 ' rate charge.
-                If DiaryViewModel?.ItemModel Is Nothing Then Continue For
+                If DiaryViewModel?.DiaryModel Is Nothing Then Continue For
 
                 ' A diary with no rate charge takes the default standard charge and is flagged
                 ' so the change is sent at its next sync.
-                If DiaryViewModel.ItemModel.ActivityRateChargeGuid Is Nothing Then
+                If DiaryViewModel.DiaryModel.ActivityRateChargeGuid Is Nothing Then
 
                     'if we update all the guids to assume a standard template we dont need to worry about this if JIF charging is 0
-                    DiaryViewModel.ItemModel.ActivityRateChargeGuid = ActivityRateChargeViewModelCollection.DefaultStandardActivityRateChargeViewModel.ID
+                    DiaryViewModel.DiaryModel.ActivityRateChargeGuid = ActivityRateChargeViewModelCollection.DefaultStandardActivityRateChargeViewModel.EntityGuid
 
                     'Flag it as required an update....
                     'Next time it syncs it will push itself up to date
-                    DiaryViewModel.ItemModel.ModelUpdateRequired = True
+                    DiaryViewModel.DiaryModel.ModelUpdateRequired = True
 
 
                 End If

@@ -959,11 +959,11 @@ Partial Public Class AddPupilManagerViewModel
             Dim pupil As New AddPupilViewModel(Me)
             Dim iSubject = SubjectLK.Where(Function(x) x.SubjectDsc = pupilWB.Subject).FirstOrDefault
             If iSubject Is Nothing Then
-                ' An unmatched subject, gender or teaching group is stored as Guid.Empty
+                ' An unmatched subject, gender or teaching group is stored as AppGuid.Empty
                 ' rather than Nothing.
-                pupil.Subject = Guid.Empty
+                pupil.Subject = AppGuid.Empty
             Else
-                pupil.Subject = iSubject.ID
+                pupil.Subject = iSubject.Subject
             End If
             ' Gender is matched by prefix, so a single letter such as "M" picks the first
             ' gender whose description starts with it, in GenderLK order. This searches the
@@ -971,15 +971,15 @@ Partial Public Class AddPupilManagerViewModel
             ' String.StartsWith throws if the cell value is Nothing.
             Dim iGender = GenderLK.Where(Function(x) x.GenderDsc.StartsWith(pupilWB.Gender)).FirstOrDefault
             If iGender Is Nothing Then
-                pupil.Gender = Guid.Empty
+                pupil.Gender = AppGuid.Empty
             Else
-                pupil.Gender = iGender.ID
+                pupil.Gender = iGender.Gender
             End If
             Dim iTeachingGroup = TeachingGroupLK.Where(Function(x) x.TeachingGroupDsc = pupilWB.TeachingGroup).FirstOrDefault
             If iTeachingGroup Is Nothing Then
-                pupil.TeachingGroup = Guid.Empty
+                pupil.TeachingGroup = AppGuid.Empty
             Else
-                pupil.TeachingGroup = iTeachingGroup.ID
+                pupil.TeachingGroup = iTeachingGroup.TeachingGroup
             End If
             ' School years are matched on their display text, not their key. A row whose text
             ' matches no entry gets the default pair, which has key 0 and text Nothing.

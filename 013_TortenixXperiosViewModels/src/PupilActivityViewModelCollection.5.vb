@@ -54,7 +54,7 @@ Partial Public Class PupilActivityViewModelCollection
             ReplyContext.Success = False
             ' This reply skips the success block below, so the token is not cancelled and the
             ' filter is not saved.
-            ReplyContext.ResultInformation = ViewModelResources.GetMissingParameter()
+            ReplyContext.Response = ViewModelResources.GetMissingParameter()
         Else
             ' There is no Case Else, so an unknown command leaves Success as the reply context
             ' was constructed.
@@ -67,7 +67,7 @@ Partial Public Class PupilActivityViewModelCollection
                     'Reload all activity information
                     ReplyContext.Success = ProcessReloadActivities(CancelToken.Token)
                     'Prepare the response
-                    ReplyContext.ResultInformation = ViewModelResources.CommandSuccess
+                    ReplyContext.Response = ViewModelResources.CommandSuccess
                     'Check for change in filter and update flag
                     CheckFilter()
                     'Update user info
@@ -96,7 +96,7 @@ Partial Public Class PupilActivityViewModelCollection
                 ' The result of SetReport alone decides success here.
                 Case ExportExcelCommand
                     'We need to export the collection
-                    ReplyContext.Success = AttachmentHelper.SetReport(Me, CommandParameter, ReplyContext.ResultInformation)
+                    ReplyContext.Success = AttachmentHelper.SetReport(Me, CommandParameter, ReplyContext.Response)
                 Case CommandParameterModel.UpdateActivityOutcome
                     'Update user info
                     ReplyContext.Success = ProcessActivityOutcome(CommandParameter)

@@ -22,10 +22,10 @@ Partial Public Class PupilActivityViewModelCollection
 
         DiaryProxy = New DiaryProxy
 
-        Dim ServerModelRCDiaryCount = Await DiaryProxy.DiaryCountByActivityplanYearIDAsync(ActivityPlanYearViewModel.ActivityPlanYear, True) 'newest before oldest
+        Dim ServerModelRCDiaryCount = Await DiaryProxy.DiaryCountByActivityplanYearIDAsync(ActivityPlanYearViewModel.ActivityPlanYearID, True) 'newest before oldest
         ' Page 1 with a page size of 100000 is meant to fetch the whole year plan in one call,
         ' so an entry is only left out if the plan holds more than 100000 of them.
-        Dim ServerModelRCDiary = Await DiaryProxy.DiarySummaryLKListByActivityPlanYearIDAsync(ActivityPlanYearViewModel.ActivityPlanYear, 1, 100000, True) 'newest before oldest
+        Dim ServerModelRCDiary = Await DiaryProxy.DiarySummaryLKListByActivityPlanYearIDAsync(ActivityPlanYearViewModel.ActivityPlanYearID, 1, 100000, True) 'newest before oldest
 
         ' Diary entries are only walked when both the count lookup and the list lookup
         ' succeeded. If either fails, this part is skipped and the method goes on to the
@@ -63,7 +63,7 @@ Partial Public Class PupilActivityViewModelCollection
                         Dim ContactProxy = New ContactProxy
                         Dim ContactServerRC As ServerModelReplyContext(Of ContactModel)
 
-                        ContactServerRC = Await ContactProxy.GetContactModelAsync(LKContact.ContactID)
+                        ContactServerRC = Await ContactProxy.ContactByIDAsync(LKContact.ContactID)
 
                         If ContactServerRC.Success = True Then
 
@@ -91,13 +91,13 @@ Partial Public Class PupilActivityViewModelCollection
         EventDelegateProxy = New EventDelegateProxy
 
 
-        ServerModelRCDiaryEvent = Await EventDelegateProxy.EventDelegateLookupByActivityPlanYearIDAsync(ActivityPlanYearViewModel.ActivityPlanYear, True) 'newest before oldest
+        ServerModelRCDiaryEvent = Await EventDelegateProxy.EventDelegateLookupByActivityPlanYearIDAsync(ActivityPlanYearViewModel.ActivityPlanYearID, True) 'newest before oldest
 
         If ServerModelRCDiaryEvent.Success Then
 
             For Each LKDiaryeventItem As LKEventDelegateModel In ServerModelRCDiaryEvent.ModelList
 
-                If Not (From item In Me.VmList Where item.ID = LKDiaryeventItem.ID).Any Then
+                If Not (From item In Me.VmList Where item.ID = LKDiaryeventItem.EventDelegateID).Any Then
 
 
                 End If

@@ -11,6 +11,18 @@ Public Class CommandReplyContext
     Public Property CollectionUpdate As Boolean
 
     ''' <summary>
+    ''' The text a list command answers with (its ResultInformation).
+    ''' </summary>
+    Public Property Response As String
+        Get
+            Return ResultInformation
+        End Get
+        Set(value As String)
+            ResultInformation = value
+        End Set
+    End Property
+
+    ''' <summary>
     ''' A processed command's success reply, for callers that set its values by name.
     ''' </summary>
     Sub New()

@@ -20,4 +20,14 @@ Public Class ServerLKModelListReplyContext(Of T As IBaseModel)
     <DataMember>
     Public Property LastSyncDateTime As Date Implements IServerLKModelListReplyContext(Of T).LastSyncDateTime
 
+    ''' <summary>
+    ''' The reply's rows as a list (Nothing while ModelList is), as a view model hands them on.
+    ''' </summary>
+    Public ReadOnly Property ReplyList As List(Of T)
+        Get
+            If ModelList Is Nothing Then Return Nothing
+            Return If(TryCast(ModelList, List(Of T)), ModelList.ToList())
+        End Get
+    End Property
+
 End Class
