@@ -178,7 +178,7 @@ Partial Public Class SLAViewModel
         Me.Debtor_SelectSLAHireViewModelCollection = HireCollection
 
         'Get the activity and then the ActivityPlan
-        For Each lkAYT As LKAcademicYearTermViewModel In Me.AcademicYearTermLK
+        For Each lkAYT As LKAcademicYearTermViewModel In Me.RootViewModel.LKAcademicYearTermViewModelCollection.VmList
             'set the current year/term for the activityplan lookup
             If lkAYT.AcademicYear = Me.AcademicYear AndAlso lkAYT.FinancialYear = Me.FinancialYear Then
                 For Each PAVM As ActivityPlanViewModel In Me.SchoolViewModel.ActivityPlanViewModelCollection.VmFilteredList.Where(Function(ap) ap.ActivityPlanType = ActivityPlanModel.ActivityPlanTypeEnum.Hire)
@@ -208,7 +208,7 @@ Partial Public Class SLAViewModel
                         End If
                         'set the Unestablished Bookings SLA
                         If PAVM.ActivityPlanDetailViewModel.UnallocatedBookingViewModelCollection IsNot Nothing Then
-                            For Each rrIPAVM As IPupilActivityViewModel In PAVM.ActivityPlanDetailViewModel.UnallocatedBookingViewModelCollection.VmList
+                            For Each rrIPAVM As IPupilActivityViewModel In PAVM.ActivityPlanDetailViewModel.UnallocatedBookingViewModelCollection.VmIpupilActivityList
                                 ' DirectCast throws InvalidCastException if any unallocated
                                 ' item is not a BookingViewModel.
                                 Dim bkVM = DirectCast(rrIPAVM, BookingViewModel)
@@ -234,7 +234,7 @@ Partial Public Class SLAViewModel
         Await PurchaseCollection.GetItemsAsync(Me.ContactID, Me.AcademicYear, Me.FinancialYear)
         Me.Debtor_SelectSLAPurchaseViewModelCollection = PurchaseCollection
         'Get the activity and then the ActivityPlan
-        For Each lkAYT As LKAcademicYearTermViewModel In Me.AcademicYearTermLK
+        For Each lkAYT As LKAcademicYearTermViewModel In Me.RootViewModel.LKAcademicYearTermViewModelCollection.VmList
             'set the current year/term for the activityplan lookup
             If lkAYT.AcademicYear = Me.AcademicYear AndAlso lkAYT.FinancialYear = Me.FinancialYear Then
                 For Each PAVM As ActivityPlanViewModel In Me.SchoolViewModel.ActivityPlanViewModelCollection.VmFilteredList.Where(Function(ap) ap.ActivityPlanType = ActivityPlanModel.ActivityPlanTypeEnum.PurchaseAgreement)
@@ -260,7 +260,7 @@ Partial Public Class SLAViewModel
                         End If
                         'set the Unestablished Bookings SLA
                         If PAVM.ActivityPlanDetailViewModel.UnallocatedBookingViewModelCollection IsNot Nothing Then
-                            For Each rrIPAVM As IPupilActivityViewModel In PAVM.ActivityPlanDetailViewModel.UnallocatedBookingViewModelCollection.VmList
+                            For Each rrIPAVM As IPupilActivityViewModel In PAVM.ActivityPlanDetailViewModel.UnallocatedBookingViewModelCollection.VmIpupilActivityList
                                 Dim bkVM = DirectCast(rrIPAVM, BookingViewModel)
                                 bkVM.SLA = Me.SLA
                                 bkVM.SetupTypeCode = Me.SLATypeCode
@@ -288,7 +288,7 @@ Partial Public Class SLAViewModel
         For Each APVM As ActivityPlanViewModel In Me.SchoolViewModel.ActivityPlanViewModelCollection.VmFilteredList.Where(Function(ap) ap.ActivityPlanType = ActivityPlanModel.ActivityPlanTypeEnum.Tuition)
             If APVM.ActivityPlanDetailViewModel IsNot Nothing Then
                 'Add the LK and load unestablished bookings
-                For Each lkAYTVM As LKAcademicYearTermViewModel In Me.AcademicYearTermLK
+                For Each lkAYTVM As LKAcademicYearTermViewModel In Me.RootViewModel.LKAcademicYearTermViewModelCollection.VmList
                     If lkAYTVM.AcademicYear = Me.AcademicYear AndAlso lkAYTVM.FinancialYear = Me.FinancialYear Then
                         Dim rs = Await APVM.ActivityPlanDetailViewModel.LoadRelatedTuitionDataAsync(lkAYTVM)   'Load all related data.
                         ' A failed load on a plan that is not NotApplicable_Inactive ends the
@@ -302,7 +302,7 @@ Partial Public Class SLAViewModel
             End If
             'set the Unestablished Bookings SLA
             If APVM.ActivityPlanDetailViewModel.UnallocatedBookingViewModelCollection IsNot Nothing Then
-                For Each rrIPAVM As IPupilActivityViewModel In APVM.ActivityPlanDetailViewModel.UnallocatedBookingViewModelCollection.VmList
+                For Each rrIPAVM As IPupilActivityViewModel In APVM.ActivityPlanDetailViewModel.UnallocatedBookingViewModelCollection.VmIpupilActivityList
                     Dim bkVM = DirectCast(rrIPAVM, BookingViewModel)
                     bkVM.SLA = Me.SLA
                     bkVM.SetupTypeCode = Me.SLATypeCode
