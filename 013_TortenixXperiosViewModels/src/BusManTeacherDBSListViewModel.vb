@@ -238,8 +238,14 @@ Public Class BusManTeacherDBSListViewModel : Inherits DialogViewModel
     End Function
 
     Public Async Function LoadDBSListAsync() As Task
-        Await Teacher_SelectTeacherDBSInfoViewModelCollection.GetItemsAsync(Nothing, Nothing)
+        Dim ReplyContext = Await New Teacher_SelectTeacherDBSInfoProxy().SelectByAsync(Nothing, Nothing)
 
+        ' If the load fails, the current rows are left as they are.
+        If ReplyContext.Success Then
+            ' The list is cleared before loading so rows from an earlier load don't remain.
+            Teacher_SelectTeacherDBSInfoViewModelCollection.FilteredViewModelList.Clear()
+            Teacher_SelectTeacherDBSInfoViewModelCollection.FilteredViewModelList.Load(ReplyContext.ModelList)
+        End If
 
     End Function
 

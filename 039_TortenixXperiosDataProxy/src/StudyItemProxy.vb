@@ -119,6 +119,13 @@ Public Class StudyItemProxy
         Return Await UpdateStudyItemListToSyncAsync(RecordInSync, New List(Of StudyItemModel) From {StudyItemModel})
     End Function
 
+    ''' <summary>
+    ''' As above, on the master table when UseMasterDatabase is set, else on the local one.
+    ''' </summary>
+    Public Async Function UpdateStudyItemToSyncAsync(RecordInSync As Boolean, StudyItemModel As StudyItemModel, UseMasterDatabase As Boolean) As Task(Of ServerReplyContext)
+        Return Await New StudyItemProxy(UseMasterDatabase).UpdateStudyItemToSyncAsync(RecordInSync, StudyItemModel)
+    End Function
+
     Public Async Function UpdateStudyItemListToSyncAsync(ByVal RecordInSync As Boolean, StudyItemModels As List(Of StudyItemModel)) As Task(Of ServerReplyContext)
         Dim Ret As New ServerReplyContext
         Dim TableName As String = "tblStudyItem"
@@ -239,6 +246,13 @@ Public Class StudyItemProxy
             End Using
         End Using
         Return Ret
+    End Function
+
+    ''' <summary>
+    ''' As above, on the master table when UseMasterDatabase is set, else on the local one.
+    ''' </summary>
+    Public Async Function DeleteStudyItemToSyncAsync(RecordInSync As Boolean, StudyItem As Guid, UseMasterDatabase As Boolean) As Task(Of ServerReplyContext)
+        Return Await New StudyItemProxy(UseMasterDatabase).DeleteStudyItemToSyncAsync(RecordInSync, StudyItem)
     End Function
 
     Public Async Function DeleteStudyItemToSyncAsync(RecordInSync As Boolean, StudyItem As Guid) As Task(Of ServerReplyContext)

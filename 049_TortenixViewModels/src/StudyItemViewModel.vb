@@ -992,12 +992,10 @@ Partial Public Class StudyItemViewModel
 
 
     Public Async Function UpdateLKData(StudyItemProxy As StudyItemProxy) As Task
-        ' An added or modified model sends all six fields as a sync record (the study item
-        ' proxy's sync record is a StudyItemModel), and a deleted one sends only its StudyItem
-        ' key. A model that is neither sends nothing. The proxy reads the master choice from
-        ' itself, so the calls take no UseMasterDatabase argument.
+        ' An added or modified model sends all six fields as a sync record, and a deleted one
+        ' sends only its StudyItem key. A model that is neither sends nothing.
         If Me.ItemModel.WasAddedOrModified Then
-            Dim SyncModel As New StudyItemModel With {
+            Dim SyncModel As New syncStudyItemModel With {
                 .StudyItem = Me.StudyItem,
                 .StudyItemDsc = Me.StudyItemDsc,
                 .Study = Me.Study,
@@ -1006,10 +1004,10 @@ Partial Public Class StudyItemViewModel
                 .LedgerCode = Me.LedgerCode
             }
 
-            Await StudyItemProxy.UpdateStudyItemToSyncAsync(True, SyncModel)
+            Await StudyItemProxy.UpdateStudyItemToSyncAsync(True, SyncModel, False)
         Else
             If Me.ItemModel.WasDeleted Then
-                Await StudyItemProxy.DeleteStudyItemToSyncAsync(True, Me.StudyItem)
+                Await StudyItemProxy.DeleteStudyItemToSyncAsync(True, Me.StudyItem, False)
             End If
         End If
     End Function
