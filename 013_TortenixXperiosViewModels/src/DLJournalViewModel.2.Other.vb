@@ -5,20 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DLJournalViewModel
-	Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-
-		If (ItemModel IsNot Nothing) Then
-			' With a model and no dependants requested, a plain load is enough. Any dependant mask
-			' goes through the lookup view model, which must already exist.
-			If IncludeDependantsMask = 0 Then Return Await LoadDataAsync()
-			Return Await LKDLJournalViewModel.GetItemAsync(IncludeDependantsMask)
-		End If
-		Return Await LoadDataAsync()
-
-
-	End Function
-
-
 	Public Overrides Async Function GetItemAsync(ByVal ID As Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 
 		' A new proxy is set only when no item model exists yet, so an already loaded item keeps

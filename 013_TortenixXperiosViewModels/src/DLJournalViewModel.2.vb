@@ -763,8 +763,16 @@ Partial Public Class DLJournalViewModel
 
 
 	Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-		' Before the first load the key comes from the lookup row the ledger list built this entry from.
-		Return Await GetItemAsync(Me.TransID, IncludeDependantsMask)
+
+		If (ItemModel IsNot Nothing) Then
+			' With a model and no dependants requested, a plain load is enough. Any dependant mask
+			' goes through the lookup view model, which must already exist.
+			If IncludeDependantsMask = 0 Then Return Await LoadDataAsync()
+			Return Await LKDLJournalViewModel.GetItemAsync(IncludeDependantsMask)
+		End If
+		Return Await LoadDataAsync()
+
+
 	End Function
 
 
@@ -812,13 +820,35 @@ Partial Public Class DLJournalViewModel
 	End Function
 
 	''' <summary>
-	''' Reads this entry's lookup row again through the given proxy; after a failed read the
-	''' lookup keeps its old row.
+	''' After a save through DLJournalProxy: the lookup row is read again through it and the
+	''' record card's caption and fields are shown again. The record stays the journal's own
+	''' (DLJournalModel): the lookup row (LKDLJournalModel) is another type with fewer fields, so it
+	''' does not take the record's place.
 	''' </summary>
 	Public Async Function UpdateLKDataAsync(ByVal DLJournalProxy As DLJournalProxy) As Task
+		' The lookup view model is created on demand, so the update below always has a target.
 		If LKViewModel Is Nothing Then InitLookupViewModel()
-		Dim Reply = Await DLJournalProxy.DLJournalLookupItemAsync(Me.TransID)
-		If Reply.Success Then LKDLJournalViewModel.LKDLJournalModel = Reply.Model
+		' The caption is set before the await so that it shows while the data loads.
+		PaginationCaption = ItemProgressCaption
+
+		Await LKDLJournalViewModel.UpdateDataAsync(DLJournalProxy)
+
+		ComplexVmListNotify("PaginationCaption")
+		' Freshly loaded data is not a user edit, so the modified flag is reset.
+		Modified = False
+
+		' The whole model was refreshed, so every field is re-raised for bindings to reread.
+		' Labels, visibility and formatted values are not re-raised here.
+		RaisePropertyChanged("AcademicYear")
+		RaisePropertyChanged("AcademicYearTerm")
+		RaisePropertyChanged("TransDate")
+		RaisePropertyChanged("TransNo")
+		RaisePropertyChanged("TransID")
+		RaisePropertyChanged("Debtor")
+		RaisePropertyChanged("Narrative")
+		RaisePropertyChanged("TransValue")
+		RaisePropertyChanged("InvoiceTransID")
+
 	End Function
 
 	Protected Overrides Sub InitLookupViewModel()

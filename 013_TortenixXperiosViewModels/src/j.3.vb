@@ -127,15 +127,15 @@ Partial Public Class PupilActivityViewModelCollection
         'see if an email address is held and if so
         ' The delegate's own address is read from the pupil lookup, which is loaded first.
         Await EventDelegateViewModel.EnsurePupilID_PupilLKLoadedAsync()
-        Dim Email As String = EventDelegateViewModel.PupilID_Email
+        Dim Email As String = EventDelegateViewModel.Email
         Dim MessageGuid As Guid
 
         'In this case send EventDelegateViewModel to the correct pupil and EventDelegate and then the debtor depending on their availability
 
         If Not Email = "" AndAlso Not EventDelegateViewModel.Debtor Is Nothing AndAlso
-            EventDelegateViewModel.PupilID = EventDelegateViewModel.Booker Then
+            EventDelegateViewModel.Delegate = EventDelegateViewModel.Booker Then
 
-            Dim EventDelegateSendOfferReplyContext = Await SendOfferEmailAsync(EventDelegateViewModel.LKServiceTypeViewModel.EnquiryTelNo, EventDelegateViewModel.LKServiceTypeViewModel.FromEmail, "", EventDelegateViewModel.LKServiceTypeViewModel.ReplyEmail, Email, EventDelegateViewModel.FirstName, "", EventDelegateViewModel.Narrative, "", "", "", "", 100012, MessageContentTemplateModel.MessageContentTypeEnum.SendOfferEmail, False, EventDelegateViewModel.PupilID, EventDelegateViewModel.ServiceType, EventDelegateViewModel.ActivityID, EventDelegateViewModel.Debtor, Nothing)
+            Dim EventDelegateSendOfferReplyContext = Await SendOfferEmailAsync(EventDelegateViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, EventDelegateViewModel.ServiceType_ServiceTypeLK.FromEmail, "", EventDelegateViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, EventDelegateViewModel.FirstName, "", EventDelegateViewModel.Narrative, "", "", "", "", 100012, MessageContentTemplateModel.MessageContentTypeEnum.SendOfferEmail, False, EventDelegateViewModel.PupilID, EventDelegateViewModel.ServiceType, EventDelegateViewModel.ActivityID, EventDelegateViewModel.Debtor, Nothing)
 
         End If
 
