@@ -822,8 +822,7 @@ Partial Public Class DLJournalViewModel
 	''' <summary>
 	''' After a save through DLJournalProxy: the lookup row is read again through it and the
 	''' record card's caption and fields are shown again. The record stays the journal's own
-	''' (DLJournalModel): the lookup row (LKDLJournalModel) is another type with fewer fields, so it
-	''' does not take the record's place.
+	''' (DLJournalModel).
 	''' </summary>
 	Public Async Function UpdateLKDataAsync(ByVal DLJournalProxy As DLJournalProxy) As Task
 		' The lookup view model is created on demand, so the update below always has a target.
@@ -836,6 +835,12 @@ Partial Public Class DLJournalViewModel
 		ComplexVmListNotify("PaginationCaption")
 		' Freshly loaded data is not a user edit, so the modified flag is reset.
 		Modified = False
+		' The lookup row is another type than the journal's record, so the record does not take its
+		' place; a row that does not hold this journal yet (a new entry's) is read for its key.
+		If LKDLJournalViewModel.LKDLJournalModel Is Nothing OrElse LKDLJournalViewModel.LKDLJournalModel.TransID <> TransID Then
+			Dim Reply = Await DLJournalProxy.DLJournalLookupItemAsync(TransID)
+			If Reply.Success AndAlso Reply.Model IsNot Nothing Then LKDLJournalViewModel.LKDLJournalModel = Reply.Model
+		End If
 
 		' The whole model was refreshed, so every field is re-raised for bindings to reread.
 		' Labels, visibility and formatted values are not re-raised here.

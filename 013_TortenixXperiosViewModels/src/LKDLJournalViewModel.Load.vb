@@ -15,12 +15,13 @@ Partial Public Class LKDLJournalViewModel
 
     ''' <summary>
     ''' The lookup row read again through DLJournalProxy (after the journal was saved through it).
-    ''' A row with no key yet (a journal not yet saved) has nothing to read.
+    ''' A row with no key yet (a journal not yet saved) has nothing to read; a row the cache does
+    ''' not hold (yet) leaves the one held.
     ''' </summary>
     Public Async Function UpdateDataAsync(DLJournalProxy As DLJournalProxy) As Task(Of ServerReplyContext)
         If LKDLJournalModel Is Nothing OrElse LKDLJournalModel.TransID = Guid.Empty Then Return New ServerReplyContext
         Dim Reply = Await DLJournalProxy.DLJournalLookupItemAsync(LKDLJournalModel.TransID)
-        If Reply.Success Then LKDLJournalModel = Reply.Model
+        If Reply.Success AndAlso Reply.Model IsNot Nothing Then LKDLJournalModel = Reply.Model
         Return Reply.ToServerReplyContext
     End Function
 
