@@ -92,34 +92,6 @@ Partial Public Class PupilActivityViewModelCollection
     End Function
 
     ''' <summary>
-    ''' For each study member, sends an offer to the debtor when the debtor is not the pupil,
-    ''' else (or when the debtor holds no address) to the booker. Progress advances once per
-    ''' member whose offer was sent.
-    ''' </summary>
-    Private Async Function PublishStudyMemberOfferEmailAsync(StudyMemberViewModelList As List(Of StudyMemberViewModel)) As Task
-
-        Dim CloseDate As String = String.Format("{0:dd-MMM-yy}", DateTime.Now.AddDays(5))
-
-        For Each StudyMemberViewModel In StudyMemberViewModelList
-
-            Dim Subject As String = "Study Offer for " & StudyMemberViewModel.Narrative
-            Dim Sent As Boolean = False
-
-            If StudyMemberViewModel.Debtor.HasValue AndAlso StudyMemberViewModel.Debtor <> StudyMemberViewModel.PupilID Then
-                Sent = Await SendPupilActivityEmailAsync(StudyMemberViewModel, True, Subject, MessageContentTemplateModel.MessageContentTypeEnum.StudyOffer, CommunicationInfoModel.CommunicationLinkTypeEnum.StudyMemberInvite, CloseDate)
-            End If
-
-            If Not Sent AndAlso StudyMemberViewModel.Booker.HasValue Then
-                Sent = Await SendPupilActivityEmailAsync(StudyMemberViewModel, False, Subject, MessageContentTemplateModel.MessageContentTypeEnum.StudyOffer, CommunicationInfoModel.CommunicationLinkTypeEnum.StudyMemberInvite, CloseDate)
-            End If
-
-            If Sent Then Me.RootViewModel.UpdateProgress += 1
-
-        Next
-
-    End Function
-
-    ''' <summary>
     ''' An event offer goes only when an address is held, a debtor is set and the delegate is
     ''' also the booker.
     ''' </summary>
