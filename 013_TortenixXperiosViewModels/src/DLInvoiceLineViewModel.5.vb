@@ -62,21 +62,31 @@ Partial Public Class DLInvoiceLineViewModel
     End Function
 
     ''' <summary>
-    ''' As above, for the line with the given ID.
+    ''' The lookup and the item data are refreshed only when the select succeeded. On failure the
+    ''' reply is returned and the view model keeps its previous data.
     ''' </summary>
     Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 
-        If Me.ItemModel IsNot Nothing Then
-            Me.InitialiseViewModel()
-            Return New ServerReplyContext
+        Xlog(2, "Start Get Item")
+
+        Dim Result As ServerReplyContext
+        Result = Await Me.DBSelectSingleAsync(ID, IncludeDependantsMask)
+        If Result.ActionCompletedSuccessfully Then
+            ' The line proxy is read from the reply under its type name.
+            Dim ItemProxy As DLInvoiceLineProxy = DirectCast(Result(NameOf(DLInvoiceLineProxy)), DLInvoiceLineProxy)
+            ' The lookup data is updated before the main item data, so anything raised during the
+            ' data update already sees the new lookup values.
+            Await Me.UpdateLKDataAsync(ItemProxy)
+            Await Me.UpdateDataAsync(ItemProxy)
         End If
-        Return Await MyBase.GetItemAsync(ID, IncludeDependantsMask)
+
+        Return Result
 
     End Function
 
     ''' <summary>
     ''' The charge rate this line links to is read by ActivityRate_ActivityRateLK from the parent
-    ''' collection's lookup list, so only the item itself is ensured here.
+    ''' collection's lookup list, so only the item itself is read again here.
     ''' </summary>
     Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
 
