@@ -92,34 +92,6 @@ Partial Public Class PupilActivityViewModelCollection
     End Function
 
     ''' <summary>
-    ''' For each study member, sends an offer to the debtor when the debtor is not the pupil,
-    ''' else (or when the debtor holds no address) to the booker. Progress advances once per
-    ''' member whose offer was sent.
-    ''' </summary>
-    Private Async Function PublishStudyMemberOfferEmailAsync(StudyMemberViewModelList As List(Of StudyMemberViewModel)) As Task
-
-        Dim CloseDate As String = String.Format("{0:dd-MMM-yy}", DateTime.Now.AddDays(5))
-
-        For Each StudyMemberViewModel In StudyMemberViewModelList
-
-            Dim Subject As String = "Study Offer for " & StudyMemberViewModel.Narrative
-            Dim Sent As Boolean = False
-
-            If StudyMemberViewModel.Debtor.HasValue AndAlso StudyMemberViewModel.Debtor <> StudyMemberViewModel.PupilID Then
-                Sent = Await SendPupilActivityEmailAsync(StudyMemberViewModel, True, Subject, MessageContentTemplateModel.MessageContentTypeEnum.StudyOffer, CommunicationInfoModel.CommunicationLinkTypeEnum.StudyMemberInvite, CloseDate)
-            End If
-
-            If Not Sent AndAlso StudyMemberViewModel.Booker.HasValue Then
-                Sent = Await SendPupilActivityEmailAsync(StudyMemberViewModel, False, Subject, MessageContentTemplateModel.MessageContentTypeEnum.StudyOffer, CommunicationInfoModel.CommunicationLinkTypeEnum.StudyMemberInvite, CloseDate)
-            End If
-
-            If Sent Then Me.RootViewModel.UpdateProgress += 1
-
-        Next
-
-    End Function
-
-    ''' <summary>
     ''' An event offer goes only when an address is held, a debtor is set and the delegate is
     ''' also the booker.
     ''' </summary>
@@ -127,15 +99,15 @@ Partial Public Class PupilActivityViewModelCollection
         'see if an email address is held and if so
         ' The delegate's own address is read from the pupil lookup, which is loaded first.
         Await EventDelegateViewModel.EnsurePupilID_PupilLKLoadedAsync()
-        Dim Email As String = EventDelegateViewModel.PupilID_Email
+        Dim Email As String = EventDelegateViewModel.Email
         Dim MessageGuid As Guid
 
         'In this case send EventDelegateViewModel to the correct pupil and EventDelegate and then the debtor depending on their availability
 
         If Not Email = "" AndAlso Not EventDelegateViewModel.Debtor Is Nothing AndAlso
-            EventDelegateViewModel.PupilID = EventDelegateViewModel.Booker Then
+            EventDelegateViewModel.Delegate = EventDelegateViewModel.Booker Then
 
-            Dim EventDelegateSendOfferReplyContext = Await SendOfferEmailAsync(EventDelegateViewModel.LKServiceTypeViewModel.EnquiryTelNo, EventDelegateViewModel.LKServiceTypeViewModel.FromEmail, "", EventDelegateViewModel.LKServiceTypeViewModel.ReplyEmail, Email, EventDelegateViewModel.FirstName, "", EventDelegateViewModel.Narrative, "", "", "", "", 100012, MessageContentTemplateModel.MessageContentTypeEnum.SendOfferEmail, False, EventDelegateViewModel.PupilID, EventDelegateViewModel.ServiceType, EventDelegateViewModel.ActivityID, EventDelegateViewModel.Debtor, Nothing)
+            Dim EventDelegateSendOfferReplyContext = Await SendOfferEmailAsync(EventDelegateViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, EventDelegateViewModel.ServiceType_ServiceTypeLK.FromEmail, "", EventDelegateViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, EventDelegateViewModel.FirstName, "", EventDelegateViewModel.Narrative, "", "", "", "", 100012, MessageContentTemplateModel.MessageContentTypeEnum.SendOfferEmail, False, EventDelegateViewModel.PupilID, EventDelegateViewModel.ServiceType, EventDelegateViewModel.ActivityID, EventDelegateViewModel.Debtor, Nothing)
 
         End If
 
