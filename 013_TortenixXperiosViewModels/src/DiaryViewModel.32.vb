@@ -19,7 +19,7 @@ Partial Public Class DiaryViewModel
         If (Not OriginalDiaryID_DiaryLKLoaded) Then
             ' Filtered by the original entry's start time and session number, not the current
             ' ones.
-            Dim svrLK As ServerLKModelReplyContext(Of LKDiaryModel) = Await DiaryViewModel.GetOriginalDiaryLKAsync(OriginalDiaryStartDateTime, OriginalDiarySessionNo, ActivityPlanType, Me.TuitionApplicant)
+            Dim svrLK As ServerLKModelReplyContext(Of LKDiaryModel) = Await DiaryViewModel.GetOriginalDiaryLKAsync(OriginalDiaryStartDateTime, OriginalDiarySessionNo, ActivityPlanType, Me.PupilActivityID)
             If (svrLK IsNot Nothing) AndAlso (svrLK.Success) Then
                 Call DiaryViewModel.LKOriginalDiaryIDLoad(Me, CType(svrLK.ItemCollection, SortedList(Of String, LKDiaryModel)), MOSParaMode.Create)
             End If
@@ -46,7 +46,7 @@ Partial Public Class DiaryViewModel
     Public Async Function EnsureGroupMemberID_GroupMemberLKLoadedAsync() As Task
         If (Not GroupMemberID_GroupMemberLKLoaded) Then
             ' The group member list depends on the pupil activity and plan type.
-            Dim svrLK As ServerLKModelReplyContext(Of LKGroupMemberModel) = Await DiaryViewModel.GetGroupMemberLKAsync(TuitionApplicant, ActivityPlanType)
+            Dim svrLK As ServerLKModelReplyContext(Of LKGroupMemberModel) = Await DiaryViewModel.GetGroupMemberLKAsync(PupilActivityID, ActivityPlanType)
             If (svrLK IsNot Nothing) AndAlso (svrLK.Success) Then
                 Call DiaryViewModel.LKGroupMemberIDLoad(Me, CType(svrLK.ItemCollection, SortedList(Of String, LKGroupMemberModel)), MOSParaMode.Create)
             End If

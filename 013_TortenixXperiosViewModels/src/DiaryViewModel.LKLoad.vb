@@ -39,6 +39,15 @@ Partial Public Class DiaryViewModel
     End Property
 
     ''' <summary>
+    ''' The pupil activity (tuition application) the entry belongs to: the entry's TuitionApplicant.
+    ''' </summary>
+    Public ReadOnly Property PupilActivityID As Guid?
+        Get
+            Return TuitionApplicant
+        End Get
+    End Property
+
+    ''' <summary>
     ''' The pupil activity's entries of the plan type, narrowed to the original entry's start and
     ''' session number where they are known.
     ''' </summary>

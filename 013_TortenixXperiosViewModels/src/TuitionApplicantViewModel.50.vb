@@ -60,14 +60,14 @@ Public Partial Class TuitionApplicantViewModel
             Await Me.HireViewModelCollection.LoadLookupsAsync()
 
             ' Retrieve the Hire LookupTypes
-            Await Me.HireViewModelCollection.LoadListLookupsAsync(PupilActivityViewModelCollection.VMPupilActivityListLookupEnum.AcademicYear)
-            Await Me.HireViewModelCollection.LoadListLookupsAsync(PupilActivityViewModelCollection.VMPupilActivityListLookupEnum.AcademicYearTerm)
-            Await Me.HireViewModelCollection.LoadListLookupsAsync(PupilActivityViewModelCollection.VMPupilActivityListLookupEnum.ActivityRate)
-            Await Me.HireViewModelCollection.LoadListLookupsAsync(PupilActivityViewModelCollection.VMPupilActivityListLookupEnum.ServiceType)
-            Await Me.HireViewModelCollection.LoadListLookupsAsync(PupilActivityViewModelCollection.VMPupilActivityListLookupEnum.ResourceGroup)
-            Await Me.HireViewModelCollection.LoadListLookupsAsync(PupilActivityViewModelCollection.VMPupilActivityListLookupEnum.Remission)
-            Await Me.HireViewModelCollection.LoadListLookupsAsync(PupilActivityViewModelCollection.VMPupilActivityListLookupEnum.Subsidy)
-            Await Me.HireViewModelCollection.LoadListLookupsAsync(PupilActivityViewModelCollection.VMPupilActivityListLookupEnum.Bursary)
+            Await Me.HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.AcademicYear)
+            Await Me.HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.AcademicYearTerm)
+            Await Me.HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.ActivityRate)
+            Await Me.HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.ServiceType)
+            Await Me.HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.ResourceGroup)
+            Await Me.HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.Remission)
+            Await Me.HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.Subsidy)
+            Await Me.HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.Bursary)
 
             Me.HireViewModelCollection.ParentPupilActivityViewModelCollection = Me.ParentCollection
             Me.RaisePropertyChanged(NameOf(HireViewModel))
@@ -85,14 +85,14 @@ Public Partial Class TuitionApplicantViewModel
         Await Me.HireViewModelCollection.LoadLookupsAsync()
 
         ' Retrieve the lookuptypes required by the activityPlans
-        Await Me.HireViewModelCollection.LoadListLookupsAsync(PupilActivityViewModelCollection.VMPupilActivityListLookupEnum.AcademicYear)
-        Await Me.HireViewModelCollection.LoadListLookupsAsync(PupilActivityViewModelCollection.VMPupilActivityListLookupEnum.AcademicYearTerm)
-        Await Me.HireViewModelCollection.LoadListLookupsAsync(PupilActivityViewModelCollection.VMPupilActivityListLookupEnum.ActivityRate)
-        Await Me.HireViewModelCollection.LoadListLookupsAsync(PupilActivityViewModelCollection.VMPupilActivityListLookupEnum.ServiceType)
-        Await Me.HireViewModelCollection.LoadListLookupsAsync(PupilActivityViewModelCollection.VMPupilActivityListLookupEnum.ResourceGroup)
-        Await Me.HireViewModelCollection.LoadListLookupsAsync(PupilActivityViewModelCollection.VMPupilActivityListLookupEnum.Remission)
-        Await Me.HireViewModelCollection.LoadListLookupsAsync(PupilActivityViewModelCollection.VMPupilActivityListLookupEnum.Subsidy)
-        Await Me.HireViewModelCollection.LoadListLookupsAsync(PupilActivityViewModelCollection.VMPupilActivityListLookupEnum.Bursary)
+        Await Me.HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.AcademicYear)
+        Await Me.HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.AcademicYearTerm)
+        Await Me.HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.ActivityRate)
+        Await Me.HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.ServiceType)
+        Await Me.HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.ResourceGroup)
+        Await Me.HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.Remission)
+        Await Me.HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.Subsidy)
+        Await Me.HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.Bursary)
 
         Me.HireViewModelCollection.ParentPupilActivityViewModelCollection = Me.ParentCollection
 
