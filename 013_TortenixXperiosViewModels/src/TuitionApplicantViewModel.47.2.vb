@@ -81,10 +81,53 @@ Partial Public Class TuitionApplicantViewModel
                                  If TransferedFrom IsNot Nothing Then
                                      If m_TransferedFrom_TuitionApplicantLK Is Nothing OrElse m_TransferedFrom_TuitionApplicantLK.ID <> TransferedFrom.Value Then
 
-                                         ' The application is read by its ID through the program's own lookup
-                                         ' of this field (.54), which sets the field and raises its change.
-                                         Await GetTransferedFrom_TuitionApplicantLKAsync()
+                                         ' In this program the table of applications is the class, which holds the rows' shared
+                                         ' lookup cache (TuitionApplicantViewModel.TableLK); the row itself stands for it.
+                                         Dim tableViewModel As TuitionApplicantViewModel = Me
+                                         If tableViewModel IsNot Nothing Then
+                                             Dim LKCacheCol As TablesLKCacheCollection = tableViewModel._TransferedFrom_TuitionApplicantLKTableLKCache
 
+                                             m_TransferedFrom_TuitionApplicantLK = LKCacheCol.GetCache(TransferedFrom)
+
+                                             If m_TransferedFrom_TuitionApplicantLK Is Nothing Then
+                                                 Dim mySelectStatement As New SelectStatement("vwTuitionApplicant", False, "")
+                                                 With mySelectStatement
+                                                     .AddSingleCriteria("ID", OperandConstants.Equals, TransferedFrom)
+                                                     mySelectStatement.AddColumn("ID")
+                                                     mySelectStatement.AddColumn("ApplicationType")
+                                                     mySelectStatement.AddColumn("DisplayName")
+                                                     mySelectStatement.AddColumn("PupilID")
+                                                     mySelectStatement.AddColumn("Booker")
+                                                     mySelectStatement.AddColumn("ServiceType")
+                                                     mySelectStatement.AddColumn("VenueContactID")
+                                                     mySelectStatement.AddColumn("Debtor")
+                                                     mySelectStatement.AddColumn("ActivityPlan")
+                                                     mySelectStatement.AddColumn("ApplicationDateTime")
+                                                     mySelectStatement.AddColumn("ApplicationRef")
+                                                     mySelectStatement.AddColumn("Status")
+
+                                                     Dim oTable As Tortenix.Core.DataProxy.Table = Await _TortenixContext.RunSelectStatementReturnTableAsync(mySelectStatement)
+                                                     If oTable IsNot Nothing AndAlso oTable.Count = 1 Then
+                                                         Dim dr As TablesLK.DataRow = CType(oTable.Rows(0), TablesLK.DataRow)
+
+                                                         m_TransferedFrom_TuitionApplicantLK = New LKTuitionApplicantViewModel(Nothing, dr, _TortenixContext, UserSecurityGroups, tableViewModel._TransferedFrom_TuitionApplicantLKTableLKCache)
+                                                         m_TransferedFrom_TuitionApplicantLK.LoadFromRow(dr)
+                                                         tableViewModel._TransferedFrom_TuitionApplicantLKTableLKCache.AddCache(m_TransferedFrom_TuitionApplicantLK)
+                                                     End If
+
+                                                 End With
+                                             Else
+                                                 m_TransferedFrom_TuitionApplicantLK.Load()
+                                             End If
+
+
+                                             ' The lookup is read in the background, so the bindings of the field and its name are
+                                             ' told once it is held.
+                                             If m_TransferedFrom_TuitionApplicantLK IsNot Nothing Then
+                                                 Me.RaisePropertyChanged("TransferedFrom_TuitionApplicantLK")
+                                                 Me.RaisePropertyChanged("TransferedFrom_DisplayName")
+                                             End If
+                                         End If
                                      End If
                                  Else
                                      ' Clears the field if TransferedFrom became Nothing

@@ -1,0 +1,153 @@
+Imports System.IO
+Imports System.Runtime.Remoting.Messaging
+Imports System.Runtime.Remoting.Proxies
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.ViewModels
+Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
+Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
+Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
+Imports Xunit
+
+' A transferred tuition application shows the application it was transferred from (issue 16,
+' TuitionApplicantViewModel.47.2 TransferedFrom_TuitionApplicantLK): the getter's select of that
+' application, run in the background through 013's TuitionApplicantViewModel against the data
+' server's stand-in (stubs/DataServer), the picked database set up as DatabaseManagerViewModel leaves it.
+<Collection("LocalDatabase")>
+Public Class Round4TATests
+    Implements IDisposable
+
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-transfer-" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly Server As StandInServer
+    Private ReadOnly RunBackgroundThreads As Boolean = Bootstrapper.RunBackgroundThreads
+    Private ReadOnly IsDesignMode As Boolean = Bootstrapper.IsDesignMode
+    Private ReadOnly Customer As New CustomerModel With {.CustomerID = Guid.NewGuid, .CustomerNo = 500000 + New Random().Next(1, 99999), .APIKey0 = Guid.NewGuid}
+    Private ReadOnly Platform As New TestPlatform
+
+    Public Sub New()
+        Server = New StandInServer(Path.Combine(Folder, "server"))
+        Tortenix.Core.BaseProxy.InternetConnection = True
+        ProxyHelper.DataProxyAssembly = GetType(CreditReasonProxy).Assembly
+        Bootstrapper.IsDesignMode = False
+        Bootstrapper.Bind(Of IErrorLogProxy, ErrorLogProxy)()
+        Bootstrapper.RunBackgroundThreads = False
+        Bootstrapper.PlatformHelper = CType(Platform.GetTransparentProxy(), IPlatformHelper)
+        XperiosViewModel.DatabaseManagerViewModel = New DatabaseManagerViewModel
+        XperiosViewModel.ConsoleViewModel = New ConsoleViewModel
+        XperiosViewModel.CurrentConfiguration = New Configuration_SelectSummaryModel With {.StartAcademicYearMonth = 9, .EducationSystem = ConfigurationModel.EducationSystemEnum.English}
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        LocalDatabase.CloseConnections().Wait(10000)
+        Bootstrapper.RunBackgroundThreads = RunBackgroundThreads
+        Bootstrapper.IsDesignMode = IsDesignMode
+        Bootstrapper.PlatformHelper = Nothing
+        Server.Dispose()
+        Try
+            Directory.Delete(Folder, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The customer's database picked.
+    ''' </summary>
+    Private Async Function PickDatabaseAsync() As Task
+        Using Master As New CustomerProxy(True)
+            Dim Saved = Await Master.UpdateCustomerModelAsync(Customer)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        ProxyHelper.CustomerNo = Customer.CustomerNo
+        ProxyHelper.CustomerAPIKey = Customer.APIKey0.ToString.ToUpper
+        XperiosViewModel.CurrentCustomerModel = Customer
+        XperiosViewModel.CurrentUserModel = New UserModel With {.UserID = Guid.NewGuid, .LicenceAllocated = True, .ContactModel = New ContactModel With {.ContactID = Guid.NewGuid}, .UserRightModels = New List(Of UserRightModel)}
+        LocalDatabase.LocalDatabasePath = Path.Combine(Folder, "cache")
+        LocalDatabase.IsMobile = False
+        LocalDatabase.ForceResync = False
+        Dim Opened = Await LocalDatabase.OpenLocalDatabase(Customer.CustomerNo, False)
+        Assert.True(Opened.Success, Opened.ErrorContext?.Message)
+        LocalDatabase.IsNewDatabase = False
+    End Function
+
+    <Fact>
+    Public Async Function ATransferredApplicationShowsTheApplicationItWasTransferredFrom() As Task
+        Await PickDatabaseAsync()
+        Dim Earlier As New TuitionApplicantModel With {.TuitionApplicant = Guid.NewGuid, .PupilID = Guid.NewGuid, .ServiceType = Guid.NewGuid, .VenueContactID = Guid.NewGuid, .Activity = Guid.NewGuid, .Status = "T", .Notes = "Moved to the Thursday group"}
+        ' The earlier application in the cache, with the venue, service and activity its lookup joins, as a sync leaves them.
+        CreateLocalTables()
+        Using Proxy As New ContactProxy
+            Assert.True((Await Proxy.UpdateContactToSyncAsync(True, New ContactModel With {.ContactID = Earlier.VenueContactID, .ContactName = "Hill Street Primary", .ContactCategory = XperiosEnums.ContactCategoryEnum.School})).Success)
+        End Using
+        Using Proxy As New ServiceTypeProxy
+            Assert.True((Await Proxy.UpdateServiceTypeToSyncAsync(True, New ServiceTypeModel With {.ServiceType = Earlier.ServiceType, .ServiceTypeDsc = "School tuition"})).Success)
+        End Using
+        Using Proxy As New ActivityProxy
+            Assert.True((Await Proxy.UpdateActivityToSyncAsync(True, New ActivityModel With {.Activity = Earlier.Activity, .ActivityDsc = "Violin"})).Success)
+        End Using
+        Using Proxy As New TuitionApplicantProxy
+            Dim Saved = Await Proxy.UpdateTuitionApplicantToSyncAsync(True, Earlier)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Dim Contact As New ContactViewModel
+        Contact.SetRootViewModel(Contact)
+        Contact.InitialiseViewModel()
+        Dim Applications As New TuitionApplicantViewModelCollection(Contact, Contact, False)
+        Dim Card As New TuitionApplicantViewModel(Applications, True, New TuitionApplicantModel With {.TuitionApplicant = Guid.NewGuid, .PupilID = Earlier.PupilID, .Status = "A", .TransferedFrom = Earlier.TuitionApplicant, .ObjectState = DataEnums.ObjectStateEnum.Unchanged})
+        Dim Held As New TaskCompletionSource(Of Boolean)
+        AddHandler Card.PropertyChanged, Sub(sender, e)
+                                             If e.PropertyName = NameOf(TuitionApplicantViewModel.TransferedFrom_TuitionApplicantLK) Then Held.TrySetResult(True)
+                                         End Sub
+
+        ' The first read starts the lookup's select in the background; the bindings are told once it is held.
+        Dim FirstRead = Card.TransferedFrom_TuitionApplicantLK
+        Assert.Same(Held.Task, Await Task.WhenAny(Held.Task, Task.Delay(20000)))
+
+        Assert.Equal(Earlier.TuitionApplicant, Card.TransferedFrom_TuitionApplicantLK.ID)
+        Assert.Equal("Moved to the Thursday group", Card.TransferedFrom_Notes)
+        Assert.Empty(Platform.Errors)
+    End Function
+
+    ''' <summary>
+    ''' The cache's tables, as the first sync of a whole database leaves them: each proxy of 039
+    ''' makes its own local table.
+    ''' </summary>
+    Private Shared Sub CreateLocalTables()
+        For Each ProxyType In GetType(ContactProxy).Assembly.GetTypes().Where(Function(t) t.IsClass AndAlso Not t.IsAbstract AndAlso t.GetConstructor(Type.EmptyTypes) IsNot Nothing)
+            Dim Validate = ProxyType.GetMethod("ValidateLocalTable", Type.EmptyTypes)
+            If Validate Is Nothing Then Continue For
+            Using Proxy = CType(Activator.CreateInstance(ProxyType), IDisposable)
+                Dim Made = CType(Validate.Invoke(Proxy, Nothing), ServerReplyContext)
+                Assert.True(Made.Success, ProxyType.Name & ": " & Made.ErrorContext?.Message)
+            End Using
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The platform's UI calls (030's PlatformHelper in the program): error messages are kept, plain
+    ''' messages pass; any other call throws NotSupportedException.
+    ''' </summary>
+    Private Class TestPlatform
+        Inherits RealProxy
+
+        Public ReadOnly Errors As New Concurrent.ConcurrentQueue(Of String)
+
+        Public Sub New()
+            MyBase.New(GetType(IPlatformHelper))
+        End Sub
+
+        Public Overrides Function Invoke(Message As IMessage) As IMessage
+            Dim Method = CType(Message, IMethodCallMessage)
+            Select Case Method.MethodName
+                Case NameOf(IPlatformHelper.DisplayErrorMessage)
+                    Errors.Enqueue(Method.Args(0) & ": " & If(TryCast(Method.Args(1), IErrorContext)?.Message, If(TryCast(Method.Args(1), Exception)?.Message, Method.Args(1))))
+                Case NameOf(IPlatformHelper.DisplayMessage)
+                Case Else
+                    Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
+            End Select
+            Return New ReturnMessage(Nothing, Nothing, 0, Method.LogicalCallContext, Method)
+        End Function
+    End Class
+
+End Class
