@@ -141,45 +141,4 @@ Partial Public Class TuitionApplicantViewModel
         Return Await ReschedulePupilDiaryAsync()
     End Function
 
-
-    Public Async Function LoadDiaryAsync(ActivityPlanYear As Guid) As Task(Of ServerReplyContext)
-        'loads the events for the diary
-        DisplayProgressIcon = True
-        Await TuitionApplicantModel.Diary_DiaryEvent_DiaryViewed_LoadDiaryEventsInDiaryAsync(ActivityPlanYear)
-
-        'load the diary details
-        Dim LoadResponse = Await LKDiariesViewModel.LoadLKDiariesAsync(New LoadLKViewModelRequest(Of LKDiariesModel) With
-                                                          {.FilterFunc = Function(x) x.ActivityPlanYear = ActivityPlanYear,
-                                             .SetIsSelected = True})
-        If LoadResponse.ServerResponse.ServerReplyMessage <> ServerReplyMessage.Class_ActionSuccessful Then Return LoadResponse.ServerResponse
-
-
-        'need to fix the diary event dates and sessions, if a task has changed.
-        DisplayProgressIcon = True
-
-        'load the draw calendar by eliminating non-teaching days from the work days. Filtering the work days by teacher to clear teaching, preparation and pmt days
-        TuitionApplicantModel.Diary_ActivityPlanN_Calendar_List.Clear()
-
-        'build the draw calendar
-        Dim CalEventModels = New CalendarModel.CalendarTypeEnum() {CalendarModel.CalendarTypeEnum.Teaching}
-        Dim Calday = ActivityPlan_ActivityPlanYear_WorkdaySessionLK.WorkDayDate
-        Dim LastCalday = ActivityPlan_ActivityPlanYear_WorkdaySessionLK.LastDayOfAYTermWorkingDays(CalEventModels)
-        ' Walks one day at a time from the first work day to the last teaching working day, both
-        ' inclusive.
-        Do While Calday <= LastCalday
-            ' A Saturday takes the weekend working session when any weekend session exists.
-            ' Otherwise it is tested like every other day on the ElseIf branch.
-            If Calday.DayOfWeek = DayOfWeek.Saturday AndAlso Diary_SessionList.Any(Function(x) x.Weekend) Then
-                TuitionApplicantModel.Diary_ActivityPlanN_Calendar_List.Add(Diary_SessionList.FirstOrDefault(Function(x) x.Weekend AndAlso x.CalendarModelType = CalendarModel.CalendarTypeEnum.Working))
-            ElseIf ActivityPlan_ActivityPlanYear_WorkdaySessionLK.WorkDayList.Any(Function(x) x = Calday) AndAlso Diary_SessionList.Any(Function(x) Not x.Weekend) AndAlso LKDiariesViewModelList.Any(Function(x) x.CalendarTypeFlag AndAlso x.EventDay = Calday) Then
-                TuitionApplicantModel.Diary_ActivityPlanN_Calendar_List.Add(Diary_SessionList.FirstOrDefault(Function(x) Not x.Weekend AndAlso x.CalendarModelType = CalendarModel.CalendarTypeEnum.Working))
-            End If
-            Calday = Calday.AddDays(1)
-        Loop
-
-        DisplayProgressIcon = False
-
-        Return New ServerReplyContext(ServerReplyMessage.Class_ActionSuccessful)
-    End Function
-
 End Class

@@ -11,10 +11,11 @@ Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports Xunit
 
-' A transferred tuition application shows the application it was transferred from (issue 16,
-' TuitionApplicantViewModel.47.2 TransferedFrom_TuitionApplicantLK): the getter's select of that
-' application, run in the background through 013's TuitionApplicantViewModel against the data
-' server's stand-in (stubs/DataServer), the picked database set up as DatabaseManagerViewModel leaves it.
+' Issue 16, round 4, TuitionApplicantViewModel: a transferred application shows the application it
+' was transferred from (.47.2 TransferedFrom_TuitionApplicantLK, its select run in the background),
+' and an application in activity draws its plan's calendar from its diary (.52.2 LoadDiaryAsync),
+' through 013's TuitionApplicantViewModel against the data server's stand-in (stubs/DataServer), the
+' picked database set up as DatabaseManagerViewModel leaves it.
 <Collection("LocalDatabase")>
 Public Class Round4TATests
     Implements IDisposable
@@ -106,6 +107,38 @@ Public Class Round4TATests
 
         Assert.Equal(Earlier.TuitionApplicant, Card.TransferedFrom_TuitionApplicantLK.ID)
         Assert.Equal("Moved to the Thursday group", Card.TransferedFrom_Notes)
+        Assert.Empty(Platform.Errors)
+    End Function
+
+    <Fact>
+    Public Async Function AnApplicationInActivityDrawsItsPlansCalendarFromItsDiary() As Task
+        Await PickDatabaseAsync()
+        CreateLocalTables()
+        Dim ApplicantID = Guid.NewGuid
+        Dim PlanYear = Guid.NewGuid
+        Dim AcademicYear = Guid.NewGuid
+        ' A term week (Monday 8 to Friday 12 September) with two lessons of the plan and one other entry.
+        Dim Lessons = {New Date(2025, 9, 8, 16, 0, 0), New Date(2025, 9, 9, 16, 0, 0)}.Select(Function(d, i) New DiaryModel With {.Owner = ApplicantID, .TuitionApplicant = ApplicantID, .ActivityPlanYear = PlanYear, .SessionNo = i + 1, .StartDateTime = d, .DiaryEntryType = DiaryModel.DiaryEntryTypeEnum.ScheduledTuitionApplicant}).ToList
+        Dim Other As New DiaryModel With {.Owner = ApplicantID, .ActivityPlanYear = PlanYear, .StartDateTime = New Date(2025, 9, 11, 10, 0, 0), .DiaryEntryType = DiaryModel.DiaryEntryTypeEnum.OtherEntries}
+        Using Proxy As New DiaryProxy
+            Dim Saved = Await Proxy.UpdateDiaryListToSyncAsync(True, Lessons.Concat({Other}).ToList)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Dim Contact As New ContactViewModel
+        Contact.SetRootViewModel(Contact)
+        Contact.InitialiseViewModel()
+        Dim Applications As New TuitionApplicantViewModelCollection(Contact, Contact, False)
+        Applications.AcademicYearTermLK = New List(Of LKAcademicYearTermViewModel) From {New LKAcademicYearTermViewModel With {.LKAcademicYearTermModel = New LKAcademicYearTermModel With {
+            .AcademicYearTerm = Guid.NewGuid, .AcademicYear = AcademicYear, .TermNo = 1, .FromDate = New Date(2025, 9, 8), .ToDate = New Date(2025, 9, 12)}}}
+        Dim Card As New TuitionApplicantViewModel(Applications, True, New TuitionApplicantModel With {.TuitionApplicant = ApplicantID, .AcademicYear = AcademicYear, .Status = "A", .ObjectState = DataEnums.ObjectStateEnum.Unchanged})
+
+        Dim Drawn = Await Card.LoadDiaryAsync(PlanYear)
+
+        Assert.True(Drawn.Success, Drawn.ErrorContext?.Message)
+        ' The calendar draws the two lesson days of the term week.
+        Assert.Equal(2, Card.TuitionApplicantModel.Diary_ActivityPlanN_Calendar_List.Count)
+        Assert.All(Card.TuitionApplicantModel.Diary_ActivityPlanN_Calendar_List, Sub(x) Assert.False(x.Weekend))
+        Assert.False(Card.DisplayProgressIcon)
         Assert.Empty(Platform.Errors)
     End Function
 
