@@ -13,7 +13,8 @@ Imports Xunit
 
 ' Issue 16, round 4, TuitionApplicantViewModel: a transferred application shows the application it
 ' was transferred from (.47.2 TransferedFrom_TuitionApplicantLK, its select run in the background),
-' and an application in activity draws its plan's calendar from its diary (.52.2 LoadDiaryAsync),
+' an application in activity draws its plan's calendar from its diary (.52.2 LoadDiaryAsync), and
+' one whose remission asks for evidence loads it (.52.2 LoadTuitionApplicantRemissionEvidenceAsync),
 ' through 013's TuitionApplicantViewModel against the data server's stand-in (stubs/DataServer), the
 ' picked database set up as DatabaseManagerViewModel leaves it.
 <Collection("LocalDatabase")>
@@ -139,6 +140,32 @@ Public Class Round4TATests
         Assert.Equal(2, Card.TuitionApplicantModel.Diary_ActivityPlanN_Calendar_List.Count)
         Assert.All(Card.TuitionApplicantModel.Diary_ActivityPlanN_Calendar_List, Sub(x) Assert.False(x.Weekend))
         Assert.False(Card.DisplayProgressIcon)
+        Assert.Empty(Platform.Errors)
+    End Function
+
+    <Fact>
+    Public Async Function AnApplicationWhoseRemissionAsksForEvidenceLoadsItsEvidence() As Task
+        Await PickDatabaseAsync()
+        Dim ApplicantID = Guid.NewGuid
+        Using Proxy As New RemissionEvidenceProxy
+            For Each Evidence In {New RemissionEvidenceModel With {.RemissionEvidence = Guid.NewGuid, .TuitionApplicant = ApplicantID, .RemissionEvidenceDsc = "Benefit letter", .DateEvidenceProvided = Date.Today},
+                                  New RemissionEvidenceModel With {.RemissionEvidence = Guid.NewGuid, .TuitionApplicant = Guid.NewGuid, .RemissionEvidenceDsc = "Another application's", .DateEvidenceProvided = Date.Today}}
+                Dim Saved = Await Proxy.UpdateRemissionEvidenceModelAsync(Evidence)
+                Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+            Next
+        End Using
+        Dim Remission As New LKRemissionModel With {.Remission = Guid.NewGuid, .RemissionDsc = "Free school meals", .RequestEvidence = True}
+        Dim Contact As New ContactViewModel
+        Contact.SetRootViewModel(Contact)
+        Contact.InitialiseViewModel()
+        Dim Applications As New TuitionApplicantViewModelCollection(Contact, Contact, False)
+        Applications.RemissionLK = New List(Of LKRemissionViewModel) From {New LKRemissionViewModel With {.LKRemissionModel = Remission}}
+        Dim Card As New TuitionApplicantViewModel(Applications, True, New TuitionApplicantModel With {.TuitionApplicant = ApplicantID, .Remission = Remission.Remission, .Status = "A", .ObjectState = DataEnums.ObjectStateEnum.Unchanged})
+
+        Dim Loaded = Await Card.LoadTuitionApplicantRemissionEvidenceAsync()
+
+        Assert.True(Loaded.Success, Loaded.ErrorContext?.Message)
+        Assert.Equal({"Benefit letter"}, Card.RemissionEvidenceViewModelCollection.VmList.Select(Function(x) x.ItemModel.RemissionEvidenceDsc).ToArray())
         Assert.Empty(Platform.Errors)
     End Function
 
