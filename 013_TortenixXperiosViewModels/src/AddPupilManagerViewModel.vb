@@ -988,13 +988,14 @@ Partial Public Class AddPupilManagerViewModel
             pupil.LastName = pupilWB.LastName
             pupil.SchoolClass = pupilWB.SchoolClass
             ' When the row has a DOB, the DOB setter below replaces this spreadsheet school
-            ' year with the one derived from the DOB. When the row has no DOB, the setter sees
-            ' no change and the spreadsheet year stays. Swapping these two lines changes which
-            ' value wins.
+            ' year with the one derived from the DOB. When the row has no DOB, the setter is not
+            ' called (ChangePropertyValue counts Nothing over Nothing as a change, and the setter
+            ' would select the -9 entry), so the spreadsheet year stays. Swapping these two lines
+            ' changes which value wins.
             pupil.SchoolYear_SchoolYearLK = iSchoolYear
             ' DOB_IsChecked is not set here, so it stays False for an imported pupil even when
             ' a DOB arrives.
-            pupil.DOB = pupilWB.DOB
+            If pupilWB.DOB IsNot Nothing Then pupil.DOB = pupilWB.DOB
             pupil.LessonType = pupilWB.LessonType
             AddPupilList.Add(pupil)
             ' Holds the parent of the last row read, and stays Nothing when the sheet yields
