@@ -14,6 +14,37 @@ Partial Public Class DLInvoiceViewModel
 
 
 
+  ''' <summary>
+  ''' Lists this invoice and every transaction that points at it through InvoiceTransID. Deleted
+  ''' items are dropped when a model is attached. Credit notes and refunds with status "R" are
+  ''' hidden unless ShowRejected is set, and transaction types not listed here are never included.
+  ''' Results are ordered by date, then by type within a date.
+  ''' </summary>
+  ReadOnly Property RelatedTransactions As IEnumerable(Of IContactLedgerViewModel)
+    Get
+      ' The query is lazy, so it runs again against the current collection each time it is
+      ' enumerated.
+      Return Me.ContactLedgerViewModelCollection.VmList.Where(
+        Function(x)
+          If x.TransID = TransID OrElse
+                  x.InvoiceTransID = TransID Then
+            If x.ItemModelBase Is Nothing OrElse Not x.ItemModelBase.IsDeleted Then
+              If x.TransType = ActiveDebtorTransTypeEnum.INV Then Return True
+              If x.TransType = ActiveDebtorTransTypeEnum.CN AndAlso ((x.Status <> "R") Or ShowRejected = True) Then Return True
+              If x.TransType = ActiveDebtorTransTypeEnum.RF AndAlso ((x.Status <> "R") Or ShowRejected = True) Then Return True
+              If x.TransType = ActiveDebtorTransTypeEnum.JE Then Return True
+              If x.TransType = ActiveDebtorTransTypeEnum.RE Then Return True
+              If x.TransType = ActiveDebtorTransTypeEnum.DN Then Return True
+              Return False
+            End If
+          End If
+          Return False
+        End Function).OrderBy(Function(x) x.TransDate).ThenBy(Function(x) x.TransType)
+
+
+    End Get
+
+  End Property
   ReadOnly Property RelatedPaymentSchedule As PaymentScheduleViewModel
     Get
       ' If the invoice has no schedule, or its schedule is not in the collection, the result is

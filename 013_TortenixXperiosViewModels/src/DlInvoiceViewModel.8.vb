@@ -835,15 +835,6 @@ Partial Public Class DLInvoiceViewModel
         End Get
     End Property
 
-    Public ReadOnly Property RelatedTransactions As IEnumerable(Of IContactLedgerViewModel)
-        Get
-            ' Returns a lazy query over the related transaction list: entries of this invoice,
-            ' its own TransID or allocated to it through InvoiceTransID, that are not deleted.
-            ' Rejected entries (status R) show only when ShowRejected is set.
-            Return ContactLedgerViewModelCollection.VmList.Where(Function(x) (x.TransID = TransID OrElse x.InvoiceTransID = TransID) AndAlso (x.ItemModelBase Is Nothing OrElse x.ItemModelBase.IsDeleted = False) AndAlso (x.Status <> "R" OrElse ShowRejected))
-        End Get
-    End Property
-
     Public Property DebtorIsExpanded As Boolean
         Get
             Return m_DebtorIsExpanded
