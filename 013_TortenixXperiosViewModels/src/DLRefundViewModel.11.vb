@@ -34,7 +34,7 @@ Partial Public Class DLRefundViewModel
                     Return ItemModel.AuthorisedBy
                 End If
             ElseIf LKDLRefundViewModel IsNot Nothing Then
-                Return GetValue(Of Guid?)("AuthorisedBy")
+                Return LKDLRefundViewModel.GetValue(Of Guid?)("AuthorisedBy")
             End If
             Return New Guid?
         End Get
@@ -167,7 +167,7 @@ Partial Public Class DLRefundViewModel
                     Return ItemModel.AuthorisedDate
                 End If
             ElseIf LKDLRefundViewModel IsNot Nothing Then
-                Return GetValue(Of Date?)("AuthorisedDate")
+                Return LKDLRefundViewModel.GetValue(Of Date?)("AuthorisedDate")
             End If
             Return New Date?
         End Get
@@ -260,7 +260,7 @@ Partial Public Class DLRefundViewModel
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.CreatedBy
             ElseIf LKDLRefundViewModel IsNot Nothing Then
-                Return GetValue(Of Guid)("CreatedBy")
+                Return LKDLRefundViewModel.GetValue(Of Guid)("CreatedBy")
             End If
             Return New Guid
         End Get
@@ -330,7 +330,7 @@ Partial Public Class DLRefundViewModel
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.Debtor
             ElseIf LKDLRefundViewModel IsNot Nothing Then
-                Return GetValue(Of Guid)("Debtor")
+                Return LKDLRefundViewModel.GetValue(Of Guid)("Debtor")
             End If
             Return New Guid
         End Get
@@ -398,7 +398,7 @@ Partial Public Class DLRefundViewModel
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.InvoiceTransID
             ElseIf LKDLRefundViewModel IsNot Nothing Then
-                Return GetValue(Of Guid)("InvoiceTransID")
+                Return LKDLRefundViewModel.GetValue(Of Guid)("InvoiceTransID")
             End If
             Return New Guid
         End Get
@@ -469,7 +469,7 @@ Partial Public Class DLRefundViewModel
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.Narrative
             ElseIf LKDLRefundViewModel IsNot Nothing Then
-                Return GetValue(Of String)("Narrative")
+                Return LKDLRefundViewModel.GetValue(Of String)("Narrative")
             End If
             Return Nothing
         End Get
@@ -569,7 +569,7 @@ Partial Public Class DLRefundViewModel
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.Status
             ElseIf LKDLRefundViewModel IsNot Nothing Then
-                Return GetValue(Of String)("Status")
+                Return LKDLRefundViewModel.GetValue(Of String)("Status")
             End If
             Return Nothing
         End Get

@@ -1,0 +1,52 @@
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.ViewModels
+Imports Xunit
+
+' Issue 16 item 4: an invoice's allocated transactions (DLInvoiceViewModel.RelatedTransactions) back on
+' their first-commit body, read on a debtor's contact card opened on its ledger as LedgerAndSLATests
+' opens it.
+Partial Public Class LedgerAndSLATests
+
+    <Fact>
+    Public Async Function InvoiceListsItsAllocatedTransactionsByDateAndARejectedRefundOnlyWhenAsked() As Task
+        Await PickDatabaseAsync()
+        Await StoreAcademicYearAsync()
+        Dim Debtor As New ContactModel With {.ContactName = "Lea Marsh", .Individual = True, .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategoryDebtor}
+        Using Proxy As New ContactProxy
+            Assert.True((Await Proxy.UpdateContactModelAsync(Debtor)).Success)
+        End Using
+        Using Proxy As New DebtorProxy
+            Assert.True((Await Proxy.UpdateDebtorModelAsync(New DebtorModel With {.Debtor = Debtor.ContactID, .ContactModel = Debtor})).Success)
+        End Using
+        Dim Fees As New DLInvoiceModel With {.TransNo = 5, .TransDate = Date.Today.AddDays(-10), .Debtor = Debtor.ContactID, .TransValue = 120, .Status = "N", .InvoiceHeading = "Lessons"}
+        Dim Other As New DLInvoiceModel With {.TransNo = 6, .TransDate = Date.Today.AddDays(-9), .Debtor = Debtor.ContactID, .TransValue = 80, .Status = "N", .InvoiceHeading = "Exams"}
+        Using Proxy As New DLInvoiceProxy
+            Assert.True((Await Proxy.UpdateDLInvoiceModelListAsync(New List(Of DLInvoiceModel) From {Fees, Other})).Success)
+        End Using
+        Dim Paid As New DLReceiptModel With {.TransID = Guid.NewGuid, .TransNo = 8, .TransDate = Date.Today.AddDays(-5), .TransType = 520, .Debtor = Debtor.ContactID, .TransValue = 50, .Status = "A", .InvoiceTransID = Fees.TransID}
+        Using Proxy As New DLReceiptProxy
+            Assert.True((Await Proxy.UpdateDLReceiptModelListAsync(New List(Of DLReceiptModel) From {Paid})).Success)
+        End Using
+        Dim Refused As New DLRefundModel With {.TransID = Guid.NewGuid, .TransNo = 9, .TransDate = Date.Today.AddDays(-2), .TransType = 560, .Debtor = Debtor.ContactID, .TransValue = 20, .Status = "R", .InvoiceTransID = Fees.TransID}
+        Using Proxy As New DLRefundProxy
+            Assert.True((Await Proxy.UpdateDLRefundModelListAsync(New List(Of DLRefundModel) From {Refused})).Success)
+        End Using
+        Await OpenCardTablesAsync()
+        Await SyncOnceAsync()
+
+        Dim Card = Await OpenContactCardAsync(Debtor)
+        Card.SelectedTabIndex = ContactLedgerViewModelCollection.TabsEnum.TabPosts
+        Await Card.TabIndexChangedAsync(ContactLedgerViewModelCollection.TabsEnum.TabPosts)
+        Card.DebtorViewModel.SelectedTabIndex = DebtorViewModel.TabIndexEnum.TabLedger
+        Await Card.DebtorViewModel.TabIndexChangedAsync(DebtorViewModel.TabIndexEnum.TabLedger)
+        Dim Ledger = Card.ContactLedgerViewModelCollection
+        Dim Invoice = CType(Ledger.InvoiceList.Single(Function(x) x.TransID = Fees.TransID), DLInvoiceViewModel)
+
+        ' The invoice itself, then the receipt allocated to it; the other invoice and the rejected refund are left out.
+        Assert.Equal({Fees.TransID, Paid.TransID}, Invoice.RelatedTransactions.Select(Function(x) x.TransID).ToArray())
+        Invoice.ShowRejected = True
+        Assert.Equal({Fees.TransID, Paid.TransID, Refused.TransID}, Invoice.RelatedTransactions.Select(Function(x) x.TransID).ToArray())
+    End Function
+
+End Class
