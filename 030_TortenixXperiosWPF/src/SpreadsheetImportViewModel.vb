@@ -361,7 +361,7 @@ Public Class SpreadsheetImportViewModel
     End Function
 
     ''' <summary>
-    ''' Checks the template, maps each Import property of SpreadsheetDataType to its heading in row
+    ''' Checks the template, maps each non-internal property of SpreadsheetDataType to its heading in row
     ''' 3, then reads and validates every data row. It returns False when the sheet can't be
     ''' imported at all (wrong template, missing column) or a check could not be made; row issues
     ''' leave it True with ValidationPassed False.
@@ -404,9 +404,9 @@ Public Class SpreadsheetImportViewModel
         Dim ColsOk As Boolean = True
         Try
             For Each Prop In SpreadsheetDataType.GetProperties
-                ' Only properties marked Import, and not as InternalColumn, are columns.
+                ' Every property is a column, except those whose Import attribute says InternalColumn.
                 Dim Rules As Dictionary(Of String, Object) = ImportRules(Prop, GetType(Import))
-                If Not Prop.IsDefined(GetType(Import), True) OrElse CBool(RuleValue(Rules, "InternalColumn", False)) Then Continue For
+                If CBool(RuleValue(Rules, "InternalColumn", False)) Then Continue For
 
                 Dim ColMap As New SpeadsheetColumnMap With {.ColNo = -1, .ColPropertyInfo = Prop, .DateFormat = SpeadsheetColumnMap.DateFormatEnum.None}
                 ' Headings in row 3 are matched exactly and case-sensitively against the property
