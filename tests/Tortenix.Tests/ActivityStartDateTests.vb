@@ -18,63 +18,11 @@ Imports Xunit
 ' the picked database set up as DatabaseManagerViewModel leaves it (as TeacherCourseTests does).
 <Collection("LocalDatabase")>
 Public Class ActivityStartDateTests
-    Implements IDisposable
-
-    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-startdate-" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly Server As StandInServer
-    Private ReadOnly RunBackgroundThreads As Boolean = Bootstrapper.RunBackgroundThreads
-    Private ReadOnly IsDesignMode As Boolean = Bootstrapper.IsDesignMode
-    Private ReadOnly Customer As New CustomerModel With {.CustomerID = Guid.NewGuid, .CustomerNo = 500000 + New Random().Next(1, 99999), .APIKey0 = Guid.NewGuid}
-    Private ReadOnly Platform As New TestPlatform
+    Inherits XperiosStandInTests
 
     Public Sub New()
-        Server = New StandInServer(Path.Combine(Folder, "server"))
-        Tortenix.Core.BaseProxy.InternetConnection = True
-        ProxyHelper.DataProxyAssembly = GetType(CreditReasonProxy).Assembly
-        Bootstrapper.IsDesignMode = False
-        Bootstrapper.Bind(Of IErrorLogProxy, ErrorLogProxy)()
-        Bootstrapper.RunBackgroundThreads = False
-        Bootstrapper.PlatformHelper = CType(Platform.GetTransparentProxy(), IPlatformHelper)
-        XperiosViewModel.DatabaseManagerViewModel = New DatabaseManagerViewModel
-        XperiosViewModel.ConsoleViewModel = New ConsoleViewModel
-        XperiosViewModel.CurrentConfiguration = New Configuration_SelectSummaryModel With {.StartAcademicYearMonth = 9, .EducationSystem = ConfigurationModel.EducationSystemEnum.English}
+        MyBase.New("startdate", 500000)
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        LocalDatabase.CloseConnections().Wait(10000)
-        Bootstrapper.RunBackgroundThreads = RunBackgroundThreads
-        Bootstrapper.IsDesignMode = IsDesignMode
-        Bootstrapper.PlatformHelper = Nothing
-        Server.Dispose()
-        Try
-            Directory.Delete(Folder, True)
-        Catch ex As IOException
-        End Try
-    End Sub
-
-    ''' <summary>
-    ''' The customer's database picked: its key the proxies send, the local database opened.
-    ''' </summary>
-    Private Async Function PickDatabaseAsync() As Task
-        Using Master As New CustomerProxy(True)
-            Dim Saved = Await Master.UpdateCustomerModelAsync(Customer)
-            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
-        End Using
-        ProxyHelper.CustomerNo = Customer.CustomerNo
-        ProxyHelper.CustomerAPIKey = Customer.APIKey0.ToString.ToUpper
-        XperiosViewModel.CurrentCustomerModel = Customer
-        XperiosViewModel.CurrentUserModel = New UserModel With {.UserID = Guid.NewGuid, .LicenceAllocated = True, .ContactModel = New ContactModel With {.ContactID = Guid.NewGuid}, .UserRightModels = New List(Of UserRightModel)}
-        Dim Contact As New ZendevioContactViewModel With {.ZendevioContactModel = New ZendevioContactModel}
-        Contact.ZendevioID = Guid.NewGuid
-        XperiosViewModel.ZendevioContactViewModel = Contact
-        LocalDatabase.LocalDatabasePath = Path.Combine(Folder, "cache")
-        LocalDatabase.IsMobile = False
-        LocalDatabase.ForceResync = False
-        Dim Opened = Await LocalDatabase.OpenLocalDatabase(Customer.CustomerNo, False)
-        Assert.True(Opened.Success, Opened.ErrorContext?.Message)
-        LocalDatabase.IsNewDatabase = False
-        XperiosViewModel.DatabaseManagerViewModel.FirstSyncOfThisSession = True
-    End Function
 
     ''' <summary>
     ''' One pass of the sync loop the console starts, stopped as CloseDatabaseAsync stops it: the
@@ -109,7 +57,7 @@ Public Class ActivityStartDateTests
 
     <Fact>
     Public Async Function GroupMembersStartDateIsDefinedThroughItsCommand() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim MemberID = Guid.NewGuid
         Using Proxy As New DiaryProxy
             Dim Saved = Await Proxy.UpdateDiaryModelAsync(New DiaryModel With {.DiaryID = Guid.NewGuid, .Owner = MemberID, .ContactCategory = 512, .ActivityPlanYear = Guid.NewGuid, .StartDateTime = New Date(2025, 10, 13, 16, 0, 0), .Subject = "Choir"})
@@ -131,7 +79,7 @@ Public Class ActivityStartDateTests
 
     <Fact>
     Public Async Function HireLoadsItsOwnRemissionEvidence() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim HireID = Guid.NewGuid
         Using Proxy As New RemissionEvidenceProxy
             For Each Evidence In {New RemissionEvidenceModel With {.RemissionEvidence = Guid.NewGuid, .HireID = HireID, .RemissionEvidenceDsc = "Benefit letter", .DateEvidenceProvided = Date.Today},
@@ -150,7 +98,7 @@ Public Class ActivityStartDateTests
 
     <Fact>
     Public Async Function StudyMemberLoadsItsStudyByItsKey() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim Study As New StudyModel With {.Study = Guid.NewGuid, .StudyDsc = "Music theory", .StudyCode = "MT1", .ServiceType = Guid.NewGuid, .AcademicYear = Guid.NewGuid}
         Dim Enrolment As New StudyMemberModel With {.StudyMember = Guid.NewGuid, .Study = Study.Study}
         Using Proxy As New StudyProxy
@@ -167,7 +115,7 @@ Public Class ActivityStartDateTests
 
     <Fact>
     Public Async Function TeacherOpenedThroughItsContactCardLoadsAndSaves() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim ContactID = Guid.NewGuid
         Using Proxy As New TeacherProxy
             Dim Saved = Await Proxy.UpdateTeacherModelAsync(New TeacherModel With {.TeacherID = ContactID, .DateStarted = New Date(2020, 9, 1), .PayReference = "T200"})
@@ -194,31 +142,5 @@ Public Class ActivityStartDateTests
         End Using
         Assert.Empty(Platform.Errors)
     End Function
-
-    ''' <summary>
-    ''' The platform's UI calls (030's PlatformHelper in the program): error messages are kept, plain
-    ''' messages pass; any other call throws NotSupportedException.
-    ''' </summary>
-    Private Class TestPlatform
-        Inherits RealProxy
-
-        Public ReadOnly Errors As New Concurrent.ConcurrentQueue(Of String)
-
-        Public Sub New()
-            MyBase.New(GetType(IPlatformHelper))
-        End Sub
-
-        Public Overrides Function Invoke(Message As IMessage) As IMessage
-            Dim Method = CType(Message, IMethodCallMessage)
-            Select Case Method.MethodName
-                Case NameOf(IPlatformHelper.DisplayErrorMessage)
-                    Errors.Enqueue(Method.Args(0) & ": " & If(TryCast(Method.Args(1), IErrorContext)?.Message, If(TryCast(Method.Args(1), Exception)?.Message, Method.Args(1))))
-                Case NameOf(IPlatformHelper.DisplayMessage)
-                Case Else
-                    Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
-            End Select
-            Return New ReturnMessage(Nothing, Nothing, 0, Method.LogicalCallContext, Method)
-        End Function
-    End Class
 
 End Class

@@ -17,56 +17,11 @@ Imports Xunit
 ' picked database's local cache (filled as the sync fills it), the data server's stand-in behind it.
 <Collection("LocalDatabase")>
 Public Class RestoredAPTests
-    Implements IDisposable
-
-    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-ap-" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly Server As StandInServer
-    Private ReadOnly RunBackgroundThreads As Boolean = Bootstrapper.RunBackgroundThreads
-    Private ReadOnly IsDesignMode As Boolean = Bootstrapper.IsDesignMode
-    Private ReadOnly Customer As New CustomerModel With {.CustomerID = Guid.NewGuid, .CustomerNo = 500000 + New Random().Next(1, 99999), .APIKey0 = Guid.NewGuid}
-    Private ReadOnly Platform As New TestPlatform
+    Inherits XperiosStandInTests
 
     Public Sub New()
-        Server = New StandInServer(Path.Combine(Folder, "server"))
-        Tortenix.Core.BaseProxy.InternetConnection = True
-        ProxyHelper.DataProxyAssembly = GetType(CreditReasonProxy).Assembly
-        Bootstrapper.IsDesignMode = False
-        Bootstrapper.Bind(Of IErrorLogProxy, ErrorLogProxy)()
-        Bootstrapper.RunBackgroundThreads = False
-        Bootstrapper.PlatformHelper = CType(Platform.GetTransparentProxy(), IPlatformHelper)
-        XperiosViewModel.DatabaseManagerViewModel = New DatabaseManagerViewModel
-        XperiosViewModel.ConsoleViewModel = New ConsoleViewModel
-        XperiosViewModel.CurrentConfiguration = New Configuration_SelectSummaryModel With {.StartAcademicYearMonth = 9, .EducationSystem = ConfigurationModel.EducationSystemEnum.English}
+        MyBase.New("ap", 500000)
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        LocalDatabase.CloseConnections().Wait(10000)
-        Bootstrapper.RunBackgroundThreads = RunBackgroundThreads
-        Bootstrapper.IsDesignMode = IsDesignMode
-        Bootstrapper.PlatformHelper = Nothing
-        Server.Dispose()
-        Try
-            Directory.Delete(Folder, True)
-        Catch ex As IOException
-        End Try
-    End Sub
-
-    Private Async Function PickDatabaseAsync() As Task
-        Using Master As New CustomerProxy(True)
-            Dim Saved = Await Master.UpdateCustomerModelAsync(Customer)
-            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
-        End Using
-        ProxyHelper.CustomerNo = Customer.CustomerNo
-        ProxyHelper.CustomerAPIKey = Customer.APIKey0.ToString.ToUpper
-        XperiosViewModel.CurrentCustomerModel = Customer
-        XperiosViewModel.CurrentUserModel = New UserModel With {.UserID = Guid.NewGuid, .LicenceAllocated = True, .ContactModel = New ContactModel With {.ContactID = Guid.NewGuid}, .UserRightModels = New List(Of UserRightModel)}
-        LocalDatabase.LocalDatabasePath = Path.Combine(Folder, "cache")
-        LocalDatabase.IsMobile = False
-        LocalDatabase.ForceResync = False
-        Dim Opened = Await LocalDatabase.OpenLocalDatabase(Customer.CustomerNo, False)
-        Assert.True(Opened.Success, Opened.ErrorContext?.Message)
-        LocalDatabase.IsNewDatabase = False
-    End Function
 
     Private Shared Function AcademicYear(ID As Guid) As LKAcademicYearViewModel
         Return New LKAcademicYearViewModel With {.LKAcademicYearModel = New LKAcademicYearModel With {.AcademicYear = ID}}
@@ -103,31 +58,5 @@ Public Class RestoredAPTests
         Assert.Equal({Years(0).ActivityPlanYear}, Plan.ActivityPlanYearViewModelCollection.VmList.Select(Function(x) x.ActivityPlanYear).ToArray())
         Assert.Empty(Platform.Errors)
     End Function
-
-    ''' <summary>
-    ''' The platform's UI calls (030's PlatformHelper in the program): error messages are kept, plain
-    ''' messages pass; any other call throws NotSupportedException.
-    ''' </summary>
-    Private Class TestPlatform
-        Inherits RealProxy
-
-        Public ReadOnly Errors As New Concurrent.ConcurrentQueue(Of String)
-
-        Public Sub New()
-            MyBase.New(GetType(IPlatformHelper))
-        End Sub
-
-        Public Overrides Function Invoke(Message As IMessage) As IMessage
-            Dim Method = CType(Message, IMethodCallMessage)
-            Select Case Method.MethodName
-                Case NameOf(IPlatformHelper.DisplayErrorMessage)
-                    Errors.Enqueue(Method.Args(0) & ": " & If(TryCast(Method.Args(1), IErrorContext)?.Message, If(TryCast(Method.Args(1), Exception)?.Message, Method.Args(1))))
-                Case NameOf(IPlatformHelper.DisplayMessage)
-                Case Else
-                    Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
-            End Select
-            Return New ReturnMessage(Nothing, Nothing, 0, Method.LogicalCallContext, Method)
-        End Function
-    End Class
 
 End Class
