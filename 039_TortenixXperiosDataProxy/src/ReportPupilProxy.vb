@@ -280,9 +280,9 @@ Public Class ReportPupilProxy
 #Region "LocalDatabaseLookups"
     ''' <summary>
     ''' Reads non-deleted rows from the local table. Predicate is placed into the where clause
-    ''' as raw SQL, so it must name columns with the table name in use and quote its own values.
+    ''' as raw SQL, so it must name columns with the table name in use; its values go in Parameters.
     ''' </summary>
-    Async Function ReportPupilLookupAsync(Optional Predicate As String = "") As Task(Of ServerLKModelListReplyContext(Of LKReportPupilModel))
+    Async Function ReportPupilLookupAsync(Optional Predicate As String = "", Optional Parameters As IEnumerable(Of SqliteParameter) = Nothing) As Task(Of ServerLKModelListReplyContext(Of LKReportPupilModel))
         Dim reply As New ServerLKModelListReplyContext(Of LKReportPupilModel)
         Dim result As New List(Of LKReportPupilModel)
 
@@ -302,6 +302,7 @@ Public Class ReportPupilProxy
             Using cmd As New SqliteCommand(SQL, dbconn.Connection)
                 Try
                     cmd.CommandType = Data.CommandType.Text
+                    If Parameters IsNot Nothing Then cmd.Parameters.AddRange(Parameters)
                     Using sdr = Await cmd.ExecuteReaderAsync()
                         While sdr.Read
                             result.Add(ReportPupilProxy.ReadLookup(sdr))
@@ -324,7 +325,7 @@ Public Class ReportPupilProxy
     Async Function ReportPupilLookupItemAsync(ReportPupil As Guid) As Task(Of ServerLKModelReplyContext(Of LKReportPupilModel))
         Dim reply As New ServerLKModelReplyContext(Of LKReportPupilModel)
         Dim tableName = If(Me.UseMasterDatabase, "tblReportPupilMaster", "tblReportPupil")
-        Dim listReply = Await Me.ReportPupilLookupAsync($"{tableName}.ReportPupil = '{ReportPupil}'")
+        Dim listReply = Await Me.ReportPupilLookupAsync($"{tableName}.ReportPupil = @ReportPupil", {New SqliteParameter("@ReportPupil", ReportPupil.ToString)})
         If listReply.Success Then
             reply.Model = listReply.ModelList.FirstOrDefault
         Else
@@ -334,35 +335,35 @@ Public Class ReportPupilProxy
     End Function
     Async Function ReportPupilLookupByAuditionApplicantAsync(AuditionApplicant As Guid) As Task(Of ServerLKModelListReplyContext(Of LKReportPupilModel))
         Dim tableName = If(Me.UseMasterDatabase, "tblReportPupilMaster", "tblReportPupil")
-        Return Await Me.ReportPupilLookupAsync($"{tableName}.AuditionApplicant = '{AuditionApplicant}'")
+        Return Await Me.ReportPupilLookupAsync($"{tableName}.AuditionApplicant = @AuditionApplicant", {New SqliteParameter("@AuditionApplicant", AuditionApplicant.ToString)})
     End Function
     Async Function ReportPupilLookupByEventDelegateAsync(EventDelegate As Guid) As Task(Of ServerLKModelListReplyContext(Of LKReportPupilModel))
         Dim tableName = If(Me.UseMasterDatabase, "tblReportPupilMaster", "tblReportPupil")
-        Return Await Me.ReportPupilLookupAsync($"{tableName}.EventDelegate = '{EventDelegate}'")
+        Return Await Me.ReportPupilLookupAsync($"{tableName}.EventDelegate = @EventDelegate", {New SqliteParameter("@EventDelegate", EventDelegate.ToString)})
     End Function
     Async Function ReportPupilLookupByGroupMemberIDAsync(GroupMemberID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKReportPupilModel))
         Dim tableName = If(Me.UseMasterDatabase, "tblReportPupilMaster", "tblReportPupil")
-        Return Await Me.ReportPupilLookupAsync($"{tableName}.GroupMemberID = '{GroupMemberID}'")
+        Return Await Me.ReportPupilLookupAsync($"{tableName}.GroupMemberID = @GroupMemberID", {New SqliteParameter("@GroupMemberID", GroupMemberID.ToString)})
     End Function
     Async Function ReportPupilLookupByReportAuthorisedByAsync(ReportAuthorisedBy As Guid) As Task(Of ServerLKModelListReplyContext(Of LKReportPupilModel))
         Dim tableName = If(Me.UseMasterDatabase, "tblReportPupilMaster", "tblReportPupil")
-        Return Await Me.ReportPupilLookupAsync($"{tableName}.ReportAuthorisedBy = '{ReportAuthorisedBy}'")
+        Return Await Me.ReportPupilLookupAsync($"{tableName}.ReportAuthorisedBy = @ReportAuthorisedBy", {New SqliteParameter("@ReportAuthorisedBy", ReportAuthorisedBy.ToString)})
     End Function
     Async Function ReportPupilLookupByReportPeriodAsync(ReportPeriod As Guid) As Task(Of ServerLKModelListReplyContext(Of LKReportPupilModel))
         Dim tableName = If(Me.UseMasterDatabase, "tblReportPupilMaster", "tblReportPupil")
-        Return Await Me.ReportPupilLookupAsync($"{tableName}.ReportPeriod = '{ReportPeriod}'")
+        Return Await Me.ReportPupilLookupAsync($"{tableName}.ReportPeriod = @ReportPeriod", {New SqliteParameter("@ReportPeriod", ReportPeriod.ToString)})
     End Function
     Async Function ReportPupilLookupByReportTeacherIDAsync(ReportTeacherID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKReportPupilModel))
         Dim tableName = If(Me.UseMasterDatabase, "tblReportPupilMaster", "tblReportPupil")
-        Return Await Me.ReportPupilLookupAsync($"{tableName}.ReportTeacherID = '{ReportTeacherID}'")
+        Return Await Me.ReportPupilLookupAsync($"{tableName}.ReportTeacherID = @ReportTeacherID", {New SqliteParameter("@ReportTeacherID", ReportTeacherID.ToString)})
     End Function
     Async Function ReportPupilLookupByStudyMemberAsync(StudyMember As Guid) As Task(Of ServerLKModelListReplyContext(Of LKReportPupilModel))
         Dim tableName = If(Me.UseMasterDatabase, "tblReportPupilMaster", "tblReportPupil")
-        Return Await Me.ReportPupilLookupAsync($"{tableName}.StudyMember = '{StudyMember}'")
+        Return Await Me.ReportPupilLookupAsync($"{tableName}.StudyMember = @StudyMember", {New SqliteParameter("@StudyMember", StudyMember.ToString)})
     End Function
     Async Function ReportPupilLookupByTuitionApplicantAsync(TuitionApplicant As Guid) As Task(Of ServerLKModelListReplyContext(Of LKReportPupilModel))
         Dim tableName = If(Me.UseMasterDatabase, "tblReportPupilMaster", "tblReportPupil")
-        Return Await Me.ReportPupilLookupAsync($"{tableName}.TuitionApplicant = '{TuitionApplicant}'")
+        Return Await Me.ReportPupilLookupAsync($"{tableName}.TuitionApplicant = @TuitionApplicant", {New SqliteParameter("@TuitionApplicant", TuitionApplicant.ToString)})
     End Function
 
 #End Region

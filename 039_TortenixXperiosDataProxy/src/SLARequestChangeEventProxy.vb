@@ -245,9 +245,9 @@ Public Class SLARequestChangeEventProxy
 #Region "LocalDatabaseLookups"
     ''' <summary>
     ''' Reads non-deleted rows from the local table. Predicate is placed into the where clause
-    ''' as raw SQL, so it must name columns with the table name in use and quote its own values.
+    ''' as raw SQL, so it must name columns with the table name in use; its values go in Parameters.
     ''' </summary>
-    Async Function SLARequestChangeEventLookupAsync(Optional Predicate As String = "") As Task(Of ServerLKModelListReplyContext(Of LKSLARequestChangeEventModel))
+    Async Function SLARequestChangeEventLookupAsync(Optional Predicate As String = "", Optional Parameters As IEnumerable(Of SqliteParameter) = Nothing) As Task(Of ServerLKModelListReplyContext(Of LKSLARequestChangeEventModel))
         Dim reply As New ServerLKModelListReplyContext(Of LKSLARequestChangeEventModel)
         Dim result As New List(Of LKSLARequestChangeEventModel)
 
@@ -267,6 +267,7 @@ Public Class SLARequestChangeEventProxy
             Using cmd As New SqliteCommand(SQL, dbconn.Connection)
                 Try
                     cmd.CommandType = Data.CommandType.Text
+                    If Parameters IsNot Nothing Then cmd.Parameters.AddRange(Parameters)
                     Using sdr = Await cmd.ExecuteReaderAsync()
                         While sdr.Read
                             result.Add(SLARequestChangeEventProxy.ReadLookup(sdr))
@@ -289,7 +290,7 @@ Public Class SLARequestChangeEventProxy
     Async Function SLARequestChangeEventLookupItemAsync(SLARequestEvent As Guid) As Task(Of ServerLKModelReplyContext(Of LKSLARequestChangeEventModel))
         Dim reply As New ServerLKModelReplyContext(Of LKSLARequestChangeEventModel)
         Dim tableName = If(Me.UseMasterDatabase, "tblSLARequestChangeEventMaster", "tblSLARequestChangeEvent")
-        Dim listReply = Await Me.SLARequestChangeEventLookupAsync($"{tableName}.SLARequestEvent = '{SLARequestEvent}'")
+        Dim listReply = Await Me.SLARequestChangeEventLookupAsync($"{tableName}.SLARequestEvent = @SLARequestEvent", {New SqliteParameter("@SLARequestEvent", SLARequestEvent.ToString)})
         If listReply.Success Then
             reply.Model = listReply.ModelList.FirstOrDefault
         Else
@@ -299,11 +300,11 @@ Public Class SLARequestChangeEventProxy
     End Function
     Async Function SLARequestChangeEventLookupByContactIDAsync(ContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKSLARequestChangeEventModel))
         Dim tableName = If(Me.UseMasterDatabase, "tblSLARequestChangeEventMaster", "tblSLARequestChangeEvent")
-        Return Await Me.SLARequestChangeEventLookupAsync($"{tableName}.ContactID = '{ContactID}'")
+        Return Await Me.SLARequestChangeEventLookupAsync($"{tableName}.ContactID = @ContactID", {New SqliteParameter("@ContactID", ContactID.ToString)})
     End Function
     Async Function SLARequestChangeEventLookupBySLARequestChangeAsync(SLARequestChange As Guid) As Task(Of ServerLKModelListReplyContext(Of LKSLARequestChangeEventModel))
         Dim tableName = If(Me.UseMasterDatabase, "tblSLARequestChangeEventMaster", "tblSLARequestChangeEvent")
-        Return Await Me.SLARequestChangeEventLookupAsync($"{tableName}.SLARequestChange = '{SLARequestChange}'")
+        Return Await Me.SLARequestChangeEventLookupAsync($"{tableName}.SLARequestChange = @SLARequestChange", {New SqliteParameter("@SLARequestChange", SLARequestChange.ToString)})
     End Function
 
 #End Region

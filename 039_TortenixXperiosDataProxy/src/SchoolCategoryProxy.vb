@@ -336,7 +336,7 @@ Public Class SchoolCategoryProxy
         Return rtn
     End Function
 
-    Public Async Function SchoolCategoryLookupAsync(Optional Predicate As String = "") As Task(Of ServerLKModelListReplyContext(Of LKSchoolCategoryModel))
+    Public Async Function SchoolCategoryLookupAsync(Optional Predicate As String = "", Optional Parameters As IEnumerable(Of SqliteParameter) = Nothing) As Task(Of ServerLKModelListReplyContext(Of LKSchoolCategoryModel))
         Dim rtn As New ServerLKModelListReplyContext(Of LKSchoolCategoryModel)
         Dim itms As New List(Of LKSchoolCategoryModel)
 
@@ -370,6 +370,7 @@ Public Class SchoolCategoryProxy
             Using cmd As New SqliteCommand(schoolCategorySql, cn.Connection)
                 Try
                     cmd.CommandType = CommandType.Text
+                    If Parameters IsNot Nothing Then cmd.Parameters.AddRange(Parameters)
                     Dim sdr = Await cmd.ExecuteReaderAsync()
                     Using (sdr)
                         Do While sdr.Read()
@@ -398,7 +399,7 @@ Public Class SchoolCategoryProxy
 
         ' The predicate qualifies SchoolCategory with the table name that LookupSQL selects from.
         ' Model is Nothing when no row matches or when the row is soft-deleted.
-        Dim lookupResponse = Await SchoolCategoryLookupAsync(String.Format(tableName & ".SchoolCategory = '{0}'", SchoolCategory))
+        Dim lookupResponse = Await SchoolCategoryLookupAsync(tableName & ".SchoolCategory = @SchoolCategory", {New SqliteParameter("@SchoolCategory", SchoolCategory.ToString)})
         If lookupResponse.Success Then
             rtn.Model = lookupResponse.ModelList.FirstOrDefault
         Else

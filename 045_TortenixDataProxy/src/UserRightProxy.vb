@@ -125,17 +125,6 @@ Public Class UserRightProxy
 
 #End Region
 
-#Region "UpdateAsync"
-    Public Async Function UpdateUserRightAsync(ByVal UserRightModel As UserRightModel, Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
-        Dim cmd As ServerReplyContext
-
-        cmd = Await Me.UpdateAsync(Of UserRightModel)("UserRight", UserRightModel, UseMaster).ConfigureAwait(False)
-        If cmd.Success Then UserRightModel.AcceptAllChanges()
-        Return cmd
-
-    End Function
-#End Region
-
 #Region "GetToSyncAsync"
 
     Public Async Function GetUserRightToSyncAsync(ByVal LastSyncDateTime As DateTime, ByVal Offset As Integer, ByVal Take As Integer, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of UserRightModel))

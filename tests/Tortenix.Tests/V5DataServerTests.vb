@@ -96,7 +96,7 @@ Public Class V5DataServerTests
         Assert.True((Await New ContactProxy(Key).UpdateContactAsync(User.ContactModel)).Success)
         Assert.True((Await New UserProxy(Key).UpdateUserAsync(User)).Success)
         Dim Group = Guid.NewGuid
-        Assert.True((Await New UserRightProxy(Key).UpdateUserRightAsync(New UserRightModel With {.UserID = User.UserID, .UserGroup = Group})).Success)
+        Assert.True((Await New Tortenix.Xperios.DataProxy.UserRightProxy(Key).UpdateUserRightModelAsync(New Tortenix.Xperios.Models.UserRightModel With {.UserID = User.UserID, .UserGroup = Group})).Success)
         For Each FunctionKey In Rights
             Assert.True((Await New UserGroupRightProxy(Key).UpdateUserGroupRightAsync(New UserGroupRightModel With {.UserGroupRight = Guid.NewGuid, .UserGroup = Group, .FunctionKey = FunctionKey, .ReadAccess = True, .WriteAccess = True})).Success)
         Next
