@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Runtime.Remoting.Messaging
 Imports System.Runtime.Remoting.Proxies
 Imports System.Threading
@@ -9,7 +8,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels
 Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
 Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
-Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports Xunit
 
 ' Issue 16's activity plan jobs through 013's view models against the data server's stand-in
@@ -22,68 +20,25 @@ Imports Xunit
 ' Mono.
 <Collection("LocalDatabase")>
 Partial Public Class ActivityPlanAndImportTests
-    Implements IDisposable
+    Inherits XperiosStandInTests
 
-    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-plan-" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly Server As StandInServer
-    Private ReadOnly RunBackgroundThreads As Boolean = Bootstrapper.RunBackgroundThreads
-    Private ReadOnly IsDesignMode As Boolean = Bootstrapper.IsDesignMode
-    Private ReadOnly Customer As New CustomerModel With {.CustomerID = Guid.NewGuid, .CustomerNo = 400000 + New Random().Next(1, 99999), .APIKey0 = Guid.NewGuid}
-    Private ReadOnly Platform As New TestPlatform
     Private ReadOnly UIThreadContext As SynchronizationContext = Bootstrapper.UIThread_Context
     ' What SeedSchoolAsync stores: this academic year, the service type, activity and ledger code.
     Private ThisYear As AcademicYearModel
     Private ServiceTypeID, ActivityID, LedgerCodeID As Guid
 
     Public Sub New()
-        Server = New StandInServer(Path.Combine(Folder, "server"))
-        Tortenix.Core.BaseProxy.InternetConnection = True
-        ProxyHelper.DataProxyAssembly = GetType(CreditReasonProxy).Assembly
-        Bootstrapper.IsDesignMode = False
-        Bootstrapper.Bind(Of IErrorLogProxy, ErrorLogProxy)()
-        Bootstrapper.RunBackgroundThreads = False
-        Bootstrapper.PlatformHelper = CType(Platform.GetTransparentProxy(), IPlatformHelper)
-        Bootstrapper.Bind(Of IViewLoader)(CType(New TestViews().GetTransparentProxy(), IViewLoader))
-        ' The UI thread's context (WPF's dispatcher in the program) that the view models post to.
-        Bootstrapper.UIThread_Context = New SynchronizationContext
-        XperiosViewModel.DatabaseManagerViewModel = New DatabaseManagerViewModel
-        XperiosViewModel.ConsoleViewModel = New ConsoleViewModel
-        XperiosViewModel.CurrentConfiguration = New Configuration_SelectSummaryModel With {.StartAcademicYearMonth = 9, .EducationSystem = ConfigurationModel.EducationSystemEnum.English}
+        MyBase.New("plan", 400000, Sub()
+                                       Bootstrapper.Bind(Of IViewLoader)(CType(New TestViews().GetTransparentProxy(), IViewLoader))
+                                       ' The UI thread's context (WPF's dispatcher in the program) that the view models post to.
+                                       Bootstrapper.UIThread_Context = New SynchronizationContext
+                                   End Sub)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        LocalDatabase.CloseConnections().Wait(10000)
-        Bootstrapper.RunBackgroundThreads = RunBackgroundThreads
-        Bootstrapper.IsDesignMode = IsDesignMode
-        Bootstrapper.PlatformHelper = Nothing
+    Public Overrides Sub Dispose()
         Bootstrapper.UIThread_Context = UIThreadContext
-        Server.Dispose()
-        Try
-            Directory.Delete(Folder, True)
-        Catch ex As IOException
-        End Try
+        MyBase.Dispose()
     End Sub
-
-    Private Async Function PickDatabaseAsync() As Task
-        Using Master As New CustomerProxy(True)
-            Dim Saved = Await Master.UpdateCustomerModelAsync(Customer)
-            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
-        End Using
-        ProxyHelper.CustomerNo = Customer.CustomerNo
-        ProxyHelper.CustomerAPIKey = Customer.APIKey0.ToString.ToUpper
-        XperiosViewModel.CurrentCustomerModel = Customer
-        XperiosViewModel.CurrentUserModel = New UserModel With {.UserID = Guid.NewGuid, .LicenceAllocated = True, .ContactModel = New ContactModel With {.ContactID = Guid.NewGuid}, .UserRightModels = New List(Of UserRightModel)}
-        Dim Contact As New ZendevioContactViewModel With {.ZendevioContactModel = New ZendevioContactModel}
-        Contact.ZendevioID = Guid.NewGuid
-        XperiosViewModel.ZendevioContactViewModel = Contact
-        LocalDatabase.LocalDatabasePath = Path.Combine(Folder, "cache")
-        LocalDatabase.IsMobile = False
-        LocalDatabase.ForceResync = False
-        Dim Opened = Await LocalDatabase.OpenLocalDatabase(Customer.CustomerNo, False)
-        Assert.True(Opened.Success, Opened.ErrorContext?.Message)
-        LocalDatabase.IsNewDatabase = False
-        XperiosViewModel.DatabaseManagerViewModel.FirstSyncOfThisSession = True
-    End Function
 
     ''' <summary>
     ''' Awaits a step of the job, failing with its name if it does not end within a minute.
@@ -213,7 +168,7 @@ Partial Public Class ActivityPlanAndImportTests
 
     <Fact>
     Public Async Function AddedActivityPlanIsStoredWithItsYearOnCommit() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim School = Await SeedSchoolAsync()
         Await SyncOnceAsync()
         CreateLocalTables()
@@ -263,7 +218,7 @@ Partial Public Class ActivityPlanAndImportTests
 
     <Fact>
     Public Async Function PupilsAddedToAPlanTakeAnEntryForEachOfItsVenueSessions() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim School = Await SeedSchoolAsync()
         ' A plan of the school for this year, diarised: its two sessions at the school.
         Dim Plan As New ActivityPlanModel With {.ActivityPlanDsc = "Year 4 violin", .ServiceType = ServiceTypeID, .VenueID = School.ContactID,
@@ -349,38 +304,6 @@ Partial Public Class ActivityPlanAndImportTests
             End Using
         Next
     End Function
-
-    ''' <summary>
-    ''' The platform's UI calls (030's PlatformHelper in the program): the messages shown are kept,
-    ''' questions are answered Yes; any other call throws NotSupportedException.
-    ''' </summary>
-    Private Class TestPlatform
-        Inherits RealProxy
-
-        Public ReadOnly Messages As New Concurrent.ConcurrentQueue(Of String)
-
-        Public Sub New()
-            MyBase.New(GetType(IPlatformHelper))
-        End Sub
-
-        Public Overrides Function Invoke(Message As IMessage) As IMessage
-            Dim Method = CType(Message, IMethodCallMessage)
-            Dim Result As Object = Nothing
-            Select Case Method.MethodName
-                Case NameOf(IPlatformHelper.DisplayErrorMessage)
-                    Messages.Enqueue(Method.Args(0) & ": " & If(TryCast(Method.Args(1), IErrorContext)?.Message, If(TryCast(Method.Args(1), Exception)?.Message, Method.Args(1))))
-                Case NameOf(IPlatformHelper.DisplayMessage)
-                    Messages.Enqueue(Method.Args(0) & ": " & CStr(Method.Args(1)))
-                Case NameOf(IPlatformHelper.Question)
-                    Result = If(Method.ArgCount = 2, CObj(True), CObj(1))
-                Case NameOf(IPlatformHelper.InvokeUI)
-                    CType(Method.Args(0), Action).Invoke()
-                Case Else
-                    Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
-            End Select
-            Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
-        End Function
-    End Class
 
     ''' <summary>
     ''' The views (030's ViewLoader in the program): a dialog's view is a stand-in; the loader's

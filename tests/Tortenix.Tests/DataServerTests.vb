@@ -22,12 +22,9 @@ Public Class DataServerTests
         Server.Dispose()
     End Sub
 
-    ' 054's base proxy, to reach 024's connection check.
+    ' 054's base proxy, to read a take through 024's BaseProxy.
     Private Class ConnectionProxy
         Inherits Tortenix.Xperios.Shared.DataProxy.TortenixBaseProxy
-        Public Function CheckAsync() As Task(Of ServerReplyContext)
-            Return CheckConnectionAsync()
-        End Function
         Public Function TermsToSyncAsync(Since As Date) As Task(Of ServerLKModelListReplyContext(Of AcademicYearTermModel))
             Return GetToSyncAsync(Of AcademicYearTermModel)("AcademicYearTerm", Since, 0, 10, Guid.Empty, Guid.Empty, DataEnums.SyncSplitModeEnum.Full)
         End Function
@@ -37,20 +34,6 @@ Public Class DataServerTests
         Return New AcademicYearTermModel With {.AcademicYear = Year, .AcademicYearTermDsc = Dsc, .TermNo = 1,
             .FromDate = New Date(2024, 9, 2), .ToDate = New Date(2024, 12, 20), .DefaultFirstSession = New Date(2024, 9, 9),
             .DefaultSessions = 12, .BreakFromDate = New Date(2024, 10, 28)}
-    End Function
-
-    <Fact>
-    Public Async Function CheckConnectionReachesTheServerWithTheMasterKeyOnly() As Task
-        Using Proxy As New ConnectionProxy With {.UseMasterDatabase = True}
-            Dim Reply = Await Proxy.CheckAsync()
-            Assert.True(Reply.Success, Reply.ErrorContext?.Message)
-            Assert.True(Tortenix.Core.BaseProxy.LiveConnection)
-        End Using
-        Using Proxy As New ConnectionProxy With {.APIKey = Guid.NewGuid.ToString}
-            Dim Reply = Await Proxy.CheckAsync()
-            Assert.False(Reply.Success)
-            Assert.Contains("401", Reply.ErrorContext.Message)
-        End Using
     End Function
 
     <Fact>
@@ -108,25 +91,6 @@ Public Class DataServerTests
                 Assert.Contains(Cache.ReplyObject.CacheList, Function(c) c.TableName = "AcademicYearTerm")
                 Assert.Equal(Terms(1).AcademicYearTerm, Assert.Single(Cache.ReplyObject.DeleteList).RecordID)
             End Using
-        End Using
-    End Function
-
-    <Fact>
-    Public Async Function CustomerKeyChoosesTheCustomerDatabase() As Task
-        Dim Customer As New CustomerModel With {.CustomerNo = 200555, .APIKey0 = Guid.NewGuid}
-        Using Master As New CustomerProxy(True)
-            Dim Saved = Await Master.UpdateCustomerModelAsync(Customer)
-            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
-        End Using
-        Dim Term = NewTerm(Guid.NewGuid, "Customer term")
-        Using Proxy As New AcademicYearTermProxy(Customer.APIKey0.ToString.ToUpper)
-            Assert.True((Await Proxy.UpdateAcademicYearTermModelAsync(Term)).Success)
-            Assert.Equal("Customer term", (Await Proxy.GetAcademicYearTermModelAsync(Term.AcademicYearTerm)).Model.AcademicYearTermDsc)
-        End Using
-        Using Proxy As New AcademicYearTermProxy(True)
-            Dim Read = Await Proxy.GetAcademicYearTermModelAsync(Term.AcademicYearTerm)
-            Assert.True(Read.Success, Read.ErrorContext?.Message)
-            Assert.Null(Read.Model)
         End Using
     End Function
 

@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Runtime.Remoting.Messaging
 Imports System.Runtime.Remoting.Proxies
 Imports System.Threading
@@ -9,7 +8,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels
 Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
 Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
-Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports Xunit
 
 ' The ledger's and the SLA list's restored jobs (issue 16) through 013's view models against the
@@ -19,63 +17,16 @@ Imports Xunit
 ' ViewModelDataTests does); the views are stand-ins that take nothing (WPF does not run here).
 <Collection("LocalDatabase")>
 Public Class LedgerAndSLATests
-    Implements IDisposable
-
-    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-ledger-" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly Server As StandInServer
-    Private ReadOnly RunBackgroundThreads As Boolean = Bootstrapper.RunBackgroundThreads
-    Private ReadOnly IsDesignMode As Boolean = Bootstrapper.IsDesignMode
-    Private ReadOnly Customer As New CustomerModel With {.CustomerID = Guid.NewGuid, .CustomerNo = 400000 + New Random().Next(1, 99999), .APIKey0 = Guid.NewGuid}
-    Private ReadOnly Platform As New TestPlatform
+    Inherits XperiosStandInTests
 
     Public Sub New()
-        Server = New StandInServer(Path.Combine(Folder, "server"))
-        Tortenix.Core.BaseProxy.InternetConnection = True
-        ProxyHelper.DataProxyAssembly = GetType(CreditReasonProxy).Assembly
-        Bootstrapper.IsDesignMode = False
-        Bootstrapper.Bind(Of IErrorLogProxy, ErrorLogProxy)()
-        Bootstrapper.Bind(Of Tortenix.Core.ICommandFactory)(New TestCommands)
-        Bootstrapper.Bind(Of Tortenix.Xperios.Core.ICommandFactory)(New TestCommands)
-        Bootstrapper.Bind(Of IViewLoader)(CType(New TestViews().GetTransparentProxy(), IViewLoader))
-        Bootstrapper.RunBackgroundThreads = False
-        Bootstrapper.PlatformHelper = CType(Platform.GetTransparentProxy(), IPlatformHelper)
-        XperiosViewModel.DatabaseManagerViewModel = New DatabaseManagerViewModel
-        XperiosViewModel.ConsoleViewModel = New ConsoleViewModel
+        MyBase.New("ledger", 400000, Sub()
+                                         Bootstrapper.Bind(Of Tortenix.Core.ICommandFactory)(New TestCommands)
+                                         Bootstrapper.Bind(Of Tortenix.Xperios.Core.ICommandFactory)(New TestCommands)
+                                         Bootstrapper.Bind(Of IViewLoader)(CType(New TestViews().GetTransparentProxy(), IViewLoader))
+                                     End Sub)
         XperiosViewModel.CurrentConfiguration = New Configuration_SelectSummaryModel With {.StartAcademicYearMonth = 9, .NoOfTerms = 3, .FinalInstallmentDue = 14, .EducationSystem = ConfigurationModel.EducationSystemEnum.English}
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        LocalDatabase.CloseConnections().Wait(10000)
-        Bootstrapper.RunBackgroundThreads = RunBackgroundThreads
-        Bootstrapper.IsDesignMode = IsDesignMode
-        Bootstrapper.PlatformHelper = Nothing
-        Server.Dispose()
-        Try
-            Directory.Delete(Folder, True)
-        Catch ex As IOException
-        End Try
-    End Sub
-
-    Private Async Function PickDatabaseAsync() As Task
-        Using Master As New CustomerProxy(True)
-            Dim Saved = Await Master.UpdateCustomerModelAsync(Customer)
-            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
-        End Using
-        ProxyHelper.CustomerNo = Customer.CustomerNo
-        ProxyHelper.CustomerAPIKey = Customer.APIKey0.ToString.ToUpper
-        XperiosViewModel.CurrentCustomerModel = Customer
-        XperiosViewModel.CurrentUserModel = New UserModel With {.UserID = Guid.NewGuid, .LicenceAllocated = True, .ContactModel = New ContactModel With {.ContactID = Guid.NewGuid}, .UserRightModels = New List(Of UserRightModel)}
-        Dim Contact As New ZendevioContactViewModel With {.ZendevioContactModel = New ZendevioContactModel}
-        Contact.ZendevioID = Guid.NewGuid
-        XperiosViewModel.ZendevioContactViewModel = Contact
-        LocalDatabase.LocalDatabasePath = Path.Combine(Folder, "cache")
-        LocalDatabase.IsMobile = False
-        LocalDatabase.ForceResync = False
-        Dim Opened = Await LocalDatabase.OpenLocalDatabase(Customer.CustomerNo, False)
-        Assert.True(Opened.Success, Opened.ErrorContext?.Message)
-        LocalDatabase.IsNewDatabase = False
-        XperiosViewModel.DatabaseManagerViewModel.FirstSyncOfThisSession = True
-    End Function
 
     ''' <summary>
     ''' One pass of the sync loop the console starts, stopped as CloseDatabaseAsync stops it.
@@ -182,7 +133,7 @@ Public Class LedgerAndSLATests
 
     <Fact>
     Public Async Function ReAllocatedReceiptIsSavedOnTheInvoiceChosenInTheDialog() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Await StoreAcademicYearAsync()
         Dim Debtor As New ContactModel With {.ContactName = "Sam Reid", .Individual = True, .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategoryDebtor}
         Using Proxy As New ContactProxy
@@ -237,7 +188,7 @@ Public Class LedgerAndSLATests
 
     <Fact>
     Public Async Function TermlyScheduleKeyPlansOnePaymentForEachOpenTerm() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim Year = Await StoreAcademicYearAsync()
         Dim Debtor As New ContactModel With {.ContactName = "Ana Lopes", .Individual = True, .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategoryDebtor}
         Using Proxy As New ContactProxy
@@ -284,7 +235,7 @@ Public Class LedgerAndSLATests
 
     <Fact>
     Public Async Function SLAChosenOnTheSchoolCardTagsTheBookingsOfItsHirePlans() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim Year = Await StoreAcademicYearAsync()
         Dim School As New ContactModel With {.ContactName = "Hill Primary", .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategorySchool}
         Using Proxy As New ContactProxy
@@ -345,45 +296,6 @@ Public Class LedgerAndSLATests
         Assert.Equal(Agreement.SLA, Listed.SLA)
         Assert.Equal("Y", Listed.SetupTypeCode)
     End Function
-
-    ''' <summary>
-    ''' The platform's UI calls (030's PlatformHelper in the program): error messages are kept, plain
-    ''' messages pass and questions are answered Yes; any other call throws NotSupportedException.
-    ''' </summary>
-    Private Class TestPlatform
-        Inherits RealProxy
-
-        Public ReadOnly Errors As New Concurrent.ConcurrentQueue(Of String)
-
-        Public Sub New()
-            MyBase.New(GetType(IPlatformHelper))
-        End Sub
-
-        Public Sub Clear()
-            Dim Shown As String = Nothing
-            While Errors.TryDequeue(Shown)
-            End While
-        End Sub
-
-        Public Overrides Function Invoke(Message As IMessage) As IMessage
-            Dim Method = CType(Message, IMethodCallMessage)
-            Dim Result As Object = Nothing
-            Select Case Method.MethodName
-                Case NameOf(IPlatformHelper.DisplayErrorMessage)
-                    Errors.Enqueue(Method.Args(0) & ": " & If(TryCast(Method.Args(1), IErrorContext)?.Message, If(TryCast(Method.Args(1), Exception)?.Message, Method.Args(1))))
-                Case NameOf(IPlatformHelper.DisplayMessage)
-                Case NameOf(IPlatformHelper.InvokeUI)
-                    CType(Method.Args(0), Action).Invoke()
-                Case NameOf(IPlatformHelper.Question)
-                    Result = If(Method.ArgCount = 2, CObj(True), CObj(1))
-                Case NameOf(IPlatformHelper.QuestionAsync)
-                    Result = If(Method.ArgCount = 2, CObj(Task.FromResult(True)), CObj(Task.FromResult(1)))
-                Case Else
-                    Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
-            End Select
-            Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
-        End Function
-    End Class
 
     ''' <summary>
     ''' The views (030's ViewLoader in the program): none is made here.

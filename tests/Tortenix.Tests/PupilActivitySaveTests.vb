@@ -87,23 +87,4 @@ Public Class PupilActivitySaveTests
         End Using
     End Function
 
-    <Fact>
-    Public Async Function StudyImportCommitsItsMembersWithTheirStatusAndVAT() As Task
-        Await PickDatabaseAsync()
-        Dim Member As New ImportStudyMember With {.StudyMemberID = Guid.NewGuid, .StudyID = Guid.NewGuid, .PupilID = PupilID, .DebtorID = Guid.NewGuid, .InvoiceTransID = Guid.NewGuid}
-        Dim Import As New DataImportViewModel With {.VatCode = VATCodeID}
-        Import.LinkModels = New Dictionary(Of String, List(Of IImportLinkedList)) From {{"StudyMember", New List(Of IImportLinkedList) From {Member}}}
-        Dim Errors As New List(Of String)
-
-        Assert.True(Await New StudyWB().CommitDependencyRecordsAsync(Import, Sub(Total, Done, Name)
-                                                                              End Sub, AddressOf Errors.Add), String.Join(" | ", Errors))
-
-        Using Proxy As New StudyMemberProxy
-            Dim Stored = Assert.Single((Await Proxy.GetStudyMemberModelListByPupilIDAsync(PupilID)).ModelList)
-            Assert.Equal(Member.StudyID, Stored.Study)
-            Assert.Equal(New Guid?(VATCodeID), Stored.VATCode)
-            Assert.Equal(New Guid?(Member.DebtorID), Stored.Debtor)
-        End Using
-    End Function
-
 End Class

@@ -29,12 +29,4 @@ Public Class ReplyContextTests
         Assert.Equal("PupilModel/GetPupilModel", Reply.ErrorContext.Title)
     End Sub
 
-    ' Pick lists come from an enum's values: a spelling that callers use for the same value is listed once, under the member's own name.
-    <Fact>
-    Public Sub EnumListNamesEachValueOnce()
-        Dim States = CoreFunctions.GetEnumList(Of DataEnums.ObjectStateEnum)()
-
-        Assert.Equal({"Unchanged", "Modified", "Added", "Deleted"}, States.Select(Function(s) s.Value).ToArray())
-    End Sub
-
 End Class

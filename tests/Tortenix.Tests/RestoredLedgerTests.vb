@@ -14,7 +14,7 @@ Partial Public Class LedgerAndSLATests
     ''' Tab (the posts section, on TabIndex); the ledger's invoice current.
     ''' </summary>
     Private Async Function OpenDebtorInvoiceAsync(Name As String, TabIndex As DebtorViewModel.TabIndexEnum, Optional WithPlan As Boolean = False) As Task(Of (Card As ContactViewModel, Debtor As ContactModel, Invoice As DLInvoiceModel))
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim Year = Await StoreAcademicYearAsync()
         Dim Debtor As New ContactModel With {.ContactName = Name, .Email = "payer@example.org", .Individual = True, .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategoryDebtor}
         Using Proxy As New ContactProxy

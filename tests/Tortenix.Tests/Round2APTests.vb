@@ -10,7 +10,7 @@ Partial Public Class ActivityPlanAndImportTests
 
     <Fact>
     Public Async Function AnEditedPlanIsStoredWithItsYearOnCommit() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim School = Await SeedSchoolAsync()
         Dim Plan As New ActivityPlanModel With {.ActivityPlanDsc = "Year 4 violin", .ServiceType = ServiceTypeID, .VenueID = School.ContactID,
             .Activity = ActivityID, .LedgerCode = LedgerCodeID, .StartDate = ThisYear.DefaultFirstSession}

@@ -9,7 +9,7 @@ Partial Public Class LedgerAndSLATests
 
     <Fact>
     Public Async Function JournalEntrySavedIsOpenedAgainFromItsLedgerRow() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim Entry As New DLJournalViewModel(Nothing, False, New DLJournalModel With {.TransID = Guid.NewGuid, .TransNo = 3, .Debtor = Guid.NewGuid, .Narrative = "Balance brought forward", .TransValue = 25D}, Nothing, False)
         Dim Saved = Await Entry.UpdateItemAsync()
         Assert.True(Saved.Success, Saved.ErrorContext?.Message)

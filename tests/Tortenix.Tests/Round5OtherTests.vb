@@ -10,7 +10,7 @@ Partial Public Class LedgerAndSLATests
 
     <Fact>
     Public Async Function InvoiceListsItsAllocatedTransactionsByDateAndARejectedRefundOnlyWhenAsked() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Await StoreAcademicYearAsync()
         Dim Debtor As New ContactModel With {.ContactName = "Lea Marsh", .Individual = True, .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategoryDebtor}
         Using Proxy As New ContactProxy

@@ -1,12 +1,9 @@
-Imports System.IO
 Imports System.Threading
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels
-Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
 Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
-Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports Xunit
 
 ' 013's view models against the data server's stand-in (stubs/DataServer, in process on a free
@@ -15,65 +12,11 @@ Imports Xunit
 ' keys, open local cache) is set up as DatabaseManagerViewModel sets it.
 <Collection("LocalDatabase")>
 Public Class ViewModelDataTests
-    Implements IDisposable
-
-    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-vmdata-" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly Server As StandInServer
-    Private ReadOnly RunBackgroundThreads As Boolean = Bootstrapper.RunBackgroundThreads
-    Private ReadOnly IsDesignMode As Boolean = Bootstrapper.IsDesignMode
-    Private ReadOnly Customer As New CustomerModel With {.CustomerID = Guid.NewGuid, .CustomerNo = 200000 + New Random().Next(1, 99999), .APIKey0 = Guid.NewGuid}
+    Inherits XperiosStandInTests
 
     Public Sub New()
-        Server = New StandInServer(Path.Combine(Folder, "server"))
-        Tortenix.Core.BaseProxy.InternetConnection = True
-        ProxyHelper.DataProxyAssembly = GetType(CreditReasonProxy).Assembly
-        ' As App_Startup: the bootstrapper is up (out of design mode) and errors go to the server's log.
-        Bootstrapper.IsDesignMode = False
-        Bootstrapper.Bind(Of IErrorLogProxy, ErrorLogProxy)()
-        ' The console's input watch is a background thread (the "notasks" switch turns it off).
-        Bootstrapper.RunBackgroundThreads = False
-        XperiosViewModel.DatabaseManagerViewModel = New DatabaseManagerViewModel
-        XperiosViewModel.ConsoleViewModel = New ConsoleViewModel
+        MyBase.New("vmdata", 200000)
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        LocalDatabase.CloseConnections().Wait(10000)
-        Bootstrapper.RunBackgroundThreads = RunBackgroundThreads
-        Bootstrapper.IsDesignMode = IsDesignMode
-        Server.Dispose()
-        Try
-            Directory.Delete(Folder, True)
-        Catch ex As IOException
-        End Try
-    End Sub
-
-    ''' <summary>
-    ''' The customer stands in the master database, and the program holds it as
-    ''' ValidateDataConnectionAsync and GetCurrentUserAndCustomerDetailsAsync leave it, with its
-    ''' local cache open.
-    ''' </summary>
-    Private Async Function PickDatabaseAsync() As Task
-        Using Master As New CustomerProxy(True)
-            Dim Saved = Await Master.UpdateCustomerModelAsync(Customer)
-            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
-        End Using
-        ProxyHelper.CustomerNo = Customer.CustomerNo
-        ProxyHelper.CustomerAPIKey = Customer.APIKey0.ToString.ToUpper
-        XperiosViewModel.CurrentCustomerModel = Customer
-        XperiosViewModel.CurrentUserModel = New UserModel With {.UserID = Guid.NewGuid, .LicenceAllocated = True, .ContactModel = New ContactModel With {.ContactID = Guid.NewGuid}, .UserRightModels = New List(Of UserRightModel)}
-        Dim Contact As New ZendevioContactViewModel With {.ZendevioContactModel = New ZendevioContactModel}
-        Contact.ZendevioID = Guid.NewGuid
-        XperiosViewModel.ZendevioContactViewModel = Contact
-        LocalDatabase.LocalDatabasePath = Path.Combine(Folder, "cache")
-        LocalDatabase.IsMobile = False
-        LocalDatabase.ForceResync = False
-        Dim Opened = Await LocalDatabase.OpenLocalDatabase(Customer.CustomerNo, False)
-        Assert.True(Opened.Success, Opened.ErrorContext?.Message)
-        ' A new cache makes the first sync run the console's start-up work (menus, desktop tasks,
-        ' assistants), which is no part of these jobs.
-        LocalDatabase.IsNewDatabase = False
-        XperiosViewModel.DatabaseManagerViewModel.FirstSyncOfThisSession = True
-    End Function
 
     ''' <summary>
     ''' One pass of the sync loop the console starts, stopped as CloseDatabaseAsync stops it.
@@ -107,7 +50,7 @@ Public Class ViewModelDataTests
 
     <Fact>
     Public Async Function LookupListsTheRowsTheSyncBroughtFromTheServer() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Await SaveOnServerAsync(New CreditReasonModel With {.CreditReason = Guid.NewGuid, .CreditReasonDsc = "Teacher absent"},
                                 New CreditReasonModel With {.CreditReason = Guid.NewGuid, .CreditReasonDsc = "Lesson cancelled"},
                                 New CreditReasonModel With {.CreditReason = Guid.NewGuid, .CreditReasonDsc = "Old reason", .Archive = True})
@@ -124,7 +67,7 @@ Public Class ViewModelDataTests
 
     <Fact>
     Public Async Function ReloadedLookupKeepsTheCurrentRowSelected() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim Rows = {New CreditReasonModel With {.CreditReason = Guid.NewGuid, .CreditReasonDsc = "Teacher absent"},
                     New CreditReasonModel With {.CreditReason = Guid.NewGuid, .CreditReasonDsc = "Lesson cancelled"}}.ToList()
         Using Proxy As New CreditReasonProxy
@@ -144,7 +87,7 @@ Public Class ViewModelDataTests
 
     <Fact>
     Public Async Function RecordCardSavesAChangedFieldToTheServer() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim Reason As New CreditReasonModel With {.CreditReason = Guid.NewGuid, .CreditReasonDsc = "Lesson cancelled"}
         Await SaveOnServerAsync(Reason)
         ' The console's record-card container, as DisplayRecordCardView sets it up.
@@ -168,7 +111,7 @@ Public Class ViewModelDataTests
 
     <Fact>
     Public Async Function SyncBringsARowChangedOnTheServerIntoTheCache() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim Reason As New CreditReasonModel With {.CreditReason = Guid.NewGuid, .CreditReasonDsc = "Teacher absent"}
         Await SaveOnServerAsync(Reason)
         Await SyncOnceAsync()

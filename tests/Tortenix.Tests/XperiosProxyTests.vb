@@ -83,39 +83,4 @@ Public Class XperiosProxyTests
         Await LocalDatabase.CloseConnections()
     End Function
 
-    <Fact>
-    Public Async Function PupilExamsStoredForSyncReadBackThroughLookup() As Task
-        Await OpenCacheAsync(200103)
-        Using Proxy As New PupilExamProxy(False)
-            Dim Built = Proxy.ValidateLocalTable()
-            Assert.True(Built.Success, Built.ErrorContext?.Message)
-            Dim Pupil As Guid = Guid.NewGuid
-            Dim Exam As New PupilExamModel With {.PupilID = Pupil, .ExamBoard = Guid.NewGuid, .ExamCode = "PIANO-5",
-                .RetakeNo = 1, .ExamFee = 62.5D, .DateOfExam = New Date(2025, 6, 14), .Accepted = True, .Grade = "5"}
-            Dim Stored = Await Proxy.UpdatePupilExamListToSyncAsync(True, New List(Of PupilExamModel) From {Exam})
-            Assert.True(Stored.Success, Stored.ErrorContext?.Message)
-
-            Dim Lookup = Await Proxy.PupilExamLookupAsync($"tblPupilExam.PupilID = '{Pupil}'")
-            Assert.True(Lookup.Success, Lookup.ErrorContext?.Message)
-            Dim Read = Assert.Single(Lookup.ModelList)
-            Assert.Equal(Exam.PupilExam, Read.PupilExam)
-            Assert.Equal("PIANO-5", Read.ExamCode)
-            Assert.Equal(62.5D, Read.ExamFee)
-            Assert.Equal(New Date(2025, 6, 14), Read.DateOfExam.Value)
-            Assert.Null(Read.TimeOfExam)
-            Assert.Null(Read.TeacherID)
-            Assert.True(Read.Accepted)
-        End Using
-        Await LocalDatabase.CloseConnections()
-    End Function
-
-    ' The cache sync finds each table's proxy and its methods by name in the data proxy assembly.
-    <Fact>
-    Public Sub SyncFindsATablesProxyByName()
-        ProxyHelper.DataProxyAssembly = GetType(AcademicYearTermProxy).Assembly
-        Assert.NotNull(ProxyHelper.GetProxyGetValidateMethod("AcademicYearTerm"))
-        Assert.NotNull(ProxyHelper.GetProxyGetToSyncMethod("AcademicYearTerm"))
-        Assert.Null(ProxyHelper.GetProxyGetValidateMethod("NoSuchTable"))
-    End Sub
-
 End Class

@@ -28,7 +28,8 @@ Public MustInherit Class XperiosStandInTests
 
     ''' <param name="FolderName">Names the test's folder under the temporary path.</param>
     ''' <param name="CustomerNoBase">The customer's number is drawn above it.</param>
-    Protected Sub New(FolderName As String, CustomerNoBase As Integer)
+    ''' <param name="Bind">The test's own bindings, made before the view models are.</param>
+    Protected Sub New(FolderName As String, CustomerNoBase As Integer, Optional Bind As Action = Nothing)
         Folder = Path.Combine(Path.GetTempPath(), "tortenix-" & FolderName & "-" & Guid.NewGuid.ToString("N"))
         Customer = New CustomerModel With {.CustomerID = Guid.NewGuid, .CustomerNo = CustomerNoBase + New Random().Next(1, 99999), .APIKey0 = Guid.NewGuid}
         Server = New StandInServer(Path.Combine(Folder, "server"))
@@ -38,12 +39,13 @@ Public MustInherit Class XperiosStandInTests
         Bootstrapper.Bind(Of IErrorLogProxy, ErrorLogProxy)()
         Bootstrapper.RunBackgroundThreads = False
         Bootstrapper.PlatformHelper = CType(Platform.GetTransparentProxy(), IPlatformHelper)
+        Bind?.Invoke()
         XperiosViewModel.DatabaseManagerViewModel = New DatabaseManagerViewModel
         XperiosViewModel.ConsoleViewModel = New ConsoleViewModel
         XperiosViewModel.CurrentConfiguration = New Configuration_SelectSummaryModel With {.StartAcademicYearMonth = 9, .EducationSystem = ConfigurationModel.EducationSystemEnum.English}
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
         LocalDatabase.CloseConnections().Wait(10000)
         Bootstrapper.RunBackgroundThreads = RunBackgroundThreads
         Bootstrapper.IsDesignMode = IsDesignMode
@@ -84,28 +86,48 @@ Public MustInherit Class XperiosStandInTests
     End Function
 
     ''' <summary>
-    ''' The platform's UI calls (030's PlatformHelper in the program): error messages are kept, plain
-    ''' messages pass; any other call throws NotSupportedException.
+    ''' The platform's UI calls (030's PlatformHelper in the program): the messages shown are kept
+    ''' (errors also apart), UI work runs at once and questions are answered Yes; any other call
+    ''' throws NotSupportedException.
     ''' </summary>
     Protected Class TestPlatform
         Inherits RealProxy
 
         Public ReadOnly Errors As New Concurrent.ConcurrentQueue(Of String)
+        Public ReadOnly Messages As New Concurrent.ConcurrentQueue(Of String)
 
         Public Sub New()
             MyBase.New(GetType(IPlatformHelper))
         End Sub
 
+        Public Sub Clear()
+            Dim Shown As String = Nothing
+            While Errors.TryDequeue(Shown)
+            End While
+            While Messages.TryDequeue(Shown)
+            End While
+        End Sub
+
         Public Overrides Function Invoke(Message As IMessage) As IMessage
             Dim Method = CType(Message, IMethodCallMessage)
+            Dim Result As Object = Nothing
             Select Case Method.MethodName
                 Case NameOf(IPlatformHelper.DisplayErrorMessage)
-                    Errors.Enqueue(Method.Args(0) & ": " & If(TryCast(Method.Args(1), IErrorContext)?.Message, If(TryCast(Method.Args(1), Exception)?.Message, Method.Args(1))))
+                    Dim Shown = Method.Args(0) & ": " & If(TryCast(Method.Args(1), IErrorContext)?.Message, If(TryCast(Method.Args(1), Exception)?.Message, Method.Args(1)))
+                    Errors.Enqueue(Shown)
+                    Messages.Enqueue(Shown)
                 Case NameOf(IPlatformHelper.DisplayMessage)
+                    Messages.Enqueue(Method.Args(0) & ": " & CStr(Method.Args(1)))
+                Case NameOf(IPlatformHelper.InvokeUI)
+                    CType(Method.Args(0), Action).Invoke()
+                Case NameOf(IPlatformHelper.Question)
+                    Result = If(Method.ArgCount = 2, CObj(True), CObj(1))
+                Case NameOf(IPlatformHelper.QuestionAsync)
+                    Result = If(Method.ArgCount = 2, CObj(Task.FromResult(True)), CObj(Task.FromResult(1)))
                 Case Else
                     Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
             End Select
-            Return New ReturnMessage(Nothing, Nothing, 0, Method.LogicalCallContext, Method)
+            Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
         End Function
     End Class
 
