@@ -70,7 +70,7 @@ Public Class InsightCompiler
 
     Public Function CompileRoslyn(ByVal InsightDataProvider As DataSet, ByVal Report As InsightReport) As Boolean
         Dim runtimeDir = System.Reflection.Assembly.GetExecutingAssembly.Location
-        runtimeDir = runtimeDir.Substring(0, runtimeDir.LastIndexOf("\"))
+        runtimeDir = runtimeDir.Substring(0, runtimeDir.LastIndexOf(Path.DirectorySeparatorChar))
         sb = New StringBuilder("")
 
         ' The list must be complete before any class is generated, because BuildHeader emits a
@@ -96,8 +96,8 @@ Public Class InsightCompiler
         Try
 
             ' The Microsoft.VisualBasic reference supplies the runtime that late-bound calls on
-            ' Object need, such as SummaryFieldCallBack. System.Runtime.dll is taken from the same
-            ' directory as the core library.
+            ' Object need, such as SummaryFieldCallBack. System.Runtime.dll is taken from wherever
+            ' the framework keeps it (beside the core library on Windows, under Facades on Mono).
             Dim sourceReferences As Microsoft.CodeAnalysis.MetadataReference() = (
                       (
                           {
@@ -106,7 +106,7 @@ Public Class InsightCompiler
                            GetType(System.Data.DataRow).GetTypeInfo().Assembly.Location,
                            GetType(System.ComponentModel.TypeConverter).GetTypeInfo().Assembly.Location,
                              GetType(Microsoft.VisualBasic.Collection).GetTypeInfo().Assembly.Location,
-                              Path.Combine(Path.GetDirectoryName(GetType(System.Runtime.GCSettings).GetTypeInfo().Assembly.Location), "System.Runtime.dll")
+                              System.Reflection.Assembly.Load("System.Runtime, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a").Location
                           }
                           ).Select(Function(r) MetadataReference.CreateFromFile(r))
                       ).ToArray()

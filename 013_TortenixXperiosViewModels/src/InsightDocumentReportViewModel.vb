@@ -1773,7 +1773,6 @@ CreatePagesAtLevelOne:
 								RequiredVerticalPosition = vPagePosition
 								MaxHeight -= vStartPostion
 								vStartPostion = 0
-								Continue For
 							End If
 						End If
 						' The whole area's height is checked against the space above the page
