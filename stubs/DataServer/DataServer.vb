@@ -161,6 +161,8 @@ Partial Public Class DataServer
                         Return ServeDirectory(Db, Action, Query, Body)
                     Case "service/savetuitionapplicantservice" : Return SaveTuitionApplicantService(Db, Body)
                     Case "contact/mergematchingcontacts" : Return MergeMatchingContacts(Db, Guid.Parse(Query("PrimaryContactID")))
+                    Case "sqlmanager/executeselectquery" : Return ExecuteSelectQuery(Db, Body)
+                    Case "sqlmanager/executeselectschemainfo" : Return ExecuteSelectSchemaInfo(Db, Body)
                 End Select
 
                 For RouteNo = 0 To Routes.Length - 1
