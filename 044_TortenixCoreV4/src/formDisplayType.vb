@@ -5,32 +5,37 @@ Public Enum formDisplayType As Integer
     None = 0
     SingleDisplay = 1
     MultpleDisplay = 2
-    ' The modes the dashboard's callers name: each its own, as the forms tell them apart.
-    [Add] = 3
+    ' The modes the dashboard's callers name: each its own, as the forms tell them apart, but for
+    ' the card opened over the console's list (Properties, as the console opens a listed row): the
+    ' card keeps that list under Lookup, steps through it under frmRecordCard, offers New and
+    ' Delete under Edit, and each form updates the list's row on a save under the name its UpdateOK
+    ' tests. AddNew, Copy and View stay apart: Parent's Create, the single provision type card and
+    ' the view-only contact buttons use them for a card without that list.
+    [Add] = MultpleDisplay
     [AddNew] = 4
-    [Change] = 5
+    [Change] = MultpleDisplay
     [Copy] = 6
     [Create] = 7
     [Dialog] = 8
     [Display] = 9
-    [Display_Edit] = 10
-    [Edit] = 11
-    [EditData] = 12
+    [Display_Edit] = MultpleDisplay
+    [Edit] = MultpleDisplay
+    [EditData] = MultpleDisplay
     [Editable] = 13
-    [Fullscreen] = 14
+    [Fullscreen] = MultpleDisplay
     [Insert] = 15
-    [Lookup] = 16
-    [Maintenance] = 17
-    [ModalUpdate] = 18
-    [Modify] = 19
-    [Properties] = 20
-    [RecordCard] = 21
-    [Searching] = 22
+    [Lookup] = MultpleDisplay
+    [Maintenance] = MultpleDisplay
+    [ModalUpdate] = MultpleDisplay
+    [Modify] = MultpleDisplay
+    [Properties] = MultpleDisplay
+    [RecordCard] = MultpleDisplay
+    [Searching] = MultpleDisplay
     [Support] = 23
-    [Update] = 24
-    [UpdateRec] = 25
+    [Update] = MultpleDisplay
+    [UpdateRec] = MultpleDisplay
     [View] = 26
-    [dataDisplay] = 27
-    [frmDisplaySelect] = 28
-    [frmRecordCard] = 29
+    [dataDisplay] = MultpleDisplay
+    [frmDisplaySelect] = MultpleDisplay
+    [frmRecordCard] = MultpleDisplay
 End Enum
