@@ -306,6 +306,23 @@ Namespace Infragistics.Win.UltraWinToolbars
             MyBase.New(key)
         End Sub
         Public Property ControlName As String
+
+        ''' <summary>The control set, else the one its ControlName names on the manager's form.</summary>
+        Protected Friend Overrides Property ControlCore As Control
+            Get
+                Dim Container As Control = ToolbarsManager?.DockWithinContainer
+                If MyBase.ControlCore Is Nothing AndAlso Container IsNot Nothing AndAlso Not String.IsNullOrEmpty(ControlName) Then
+                    Do While Container.Parent IsNot Nothing
+                        Container = Container.Parent
+                    Loop
+                    MyBase.ControlCore = Container.Controls.Find(ControlName, True).FirstOrDefault
+                End If
+                Return MyBase.ControlCore
+            End Get
+            Set(value As Control)
+                MyBase.ControlCore = value
+            End Set
+        End Property
     End Class
 
     Public Class ComboBoxTool
