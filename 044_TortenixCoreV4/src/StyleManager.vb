@@ -64,9 +64,10 @@ Public Class StyleManager
 
         EnsureStyleImagesExist()
 
-        Dim strImage As String = String.Format("{0}\Images\{1}{2}.png", strRunningPath, ImageName, Common.Product.Key)
+        Dim strImage As String = Path.Combine(strRunningPath, "Images", ImageName & Common.Product.Key & ".png")
 
-        ' A Bitmap loaded from a path keeps the file open while the image is alive.
+        ' A Bitmap loaded from a path keeps the file open while the image is alive. GDI+ opens the
+        ' path as given, so it is built with the system's separator.
         Dim bImage As New Bitmap(strImage)
 
         Return bImage
