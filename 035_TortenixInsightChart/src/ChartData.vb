@@ -65,8 +65,9 @@ Public Class ChartData
             If lastSeriesField Is Nothing Or lastSeriesField <> SeriesValue Then
 
                 dr = dt.NewRow
-                ' A non-numeric or null series value is stored as 0.
-                If IsNumeric(SeriesValue) Then
+                ' A label column of text keeps its value; in a numeric one a non-numeric or null
+                ' value is stored as 0.
+                If IsNumeric(SeriesValue) OrElse dt.Columns(SeriesField).DataType Is GetType(String) Then
 
                     dr(SeriesField) = SeriesValue
 
