@@ -182,7 +182,12 @@ Namespace Infragistics.Win.UltraWinGrid
                 If value AndAlso Grid IsNot Nothing Then Grid.ActiveRow = Me
             End Set
         End Property
+        ''' <summary>Puts back the values the cells held before their edits since the last update.</summary>
         Public Sub CancelUpdate()
+            For Each Edit In m_Originals
+                FindProperty(Edit.Key.Key).SetValue(ListObject, Edit.Value)
+            Next
+            m_Originals.Clear()
         End Sub
     End Class
 

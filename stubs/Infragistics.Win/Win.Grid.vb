@@ -567,6 +567,8 @@ Namespace Infragistics.Win.UltraWinGrid
     ''' <summary>A row: one item of the bound list.</summary>
     Public Class UltraGridRow
         Private m_Cells As CellsCollection
+        ''' <summary>The values the cells edited since the last update held before, by column.</summary>
+        Private ReadOnly m_Originals As New Dictionary(Of UltraGridColumn, Object)
         Friend Sub New(grid As UltraGridBase, band As UltraGridBand, listObject As Object, listIndex As Integer)
             Me.Grid = grid
             Me.Band = band
@@ -634,6 +636,7 @@ Namespace Infragistics.Win.UltraWinGrid
             If Grid IsNot Nothing Then Grid.ActiveRow = Me
         End Sub
         Public Function Update() As Boolean
+            m_Originals.Clear()
             Return True
         End Function
         Public Sub Refresh()
@@ -667,6 +670,7 @@ Namespace Infragistics.Win.UltraWinGrid
                 Dim t = If(Nullable.GetUnderlyingType(pd.PropertyType), pd.PropertyType)
                 value = Convert.ChangeType(value, t)
             End If
+            If Not m_Originals.ContainsKey(column) Then m_Originals(column) = pd.GetValue(ListObject)
             pd.SetValue(ListObject, value)
             If Grid IsNot Nothing Then Grid.RaiseAfterCellUpdate(Cells(column))
         End Sub

@@ -292,9 +292,6 @@ Namespace Infragistics.Win.UltraWinTabControl
             End Set
         End Property
 
-        Public Sub PerformAction(action As Integer)
-        End Sub
-
         Friend Sub TabsChanged()
             If m_SelectedTab Is Nothing OrElse Not m_Tabs.Contains(m_SelectedTab) Then
                 m_SelectedTab = m_Tabs.FirstOrDefault(Function(t) t.Visible)
