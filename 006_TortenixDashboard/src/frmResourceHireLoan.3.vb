@@ -229,13 +229,10 @@ Partial Public Class frmResourceHireLoan
         Dim HireType As String = tblResourceHireLoan.HireType
         Dim IsHire As Boolean = tblResourceHireLoan.IsHire
 
+        ' The group that NewHireDisplaySetup hides for a pupil's hire.
         m_ContainerToolbarsManager = tbResourceHireLoan
         If Not m_ContainerToolbarsManager.Ribbon.Tabs("Home").Groups.Exists("HireLoan_MultipleResources") Then
             m_ContainerToolbarsManager.Ribbon.Tabs("Home").Groups.Add(New Infragistics.Win.UltraWinToolbars.RibbonGroup("HireLoan_MultipleResources", "Multiple Resources"))
-            Dim toolMultipleResources As New Infragistics.Win.UltraWinToolbars.ButtonTool("MultipleResources")
-            toolMultipleResources.SharedProps.Caption = "Multiple Resources"
-            m_ContainerToolbarsManager.Tools.Add(toolMultipleResources)
-            m_ContainerToolbarsManager.Ribbon.Tabs("Home").Groups("HireLoan_MultipleResources").Tools.AddTool("MultipleResources")
         End If
 
         If Not m_Initialised Then
@@ -393,8 +390,6 @@ Partial Public Class frmResourceHireLoan
 
     Private Sub tbResourceHireLoan_ToolClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles tbResourceHireLoan.ToolClick
         Select Case e.Tool.Key
-            Case "MultipleResources"
-                IsMultiResourceHire = Not IsMultiResourceHire
             Case "SelectPupil"
                 btnSelectPupil_Click(sender, EventArgs.Empty)
             Case "SelectPayer"

@@ -23,8 +23,4 @@ Public Class ODBCDriver
         End If
         Return Driver
     End Function
-
-    Public Function GetODBCDriverName() As String
-        Return m_DriverName
-    End Function
 End Class
