@@ -48,7 +48,7 @@ Public Class V4FormTests
 
         Private Sub ApplyDispatchBehavior(Endpoint As ServiceEndpoint, Dispatcher As EndpointDispatcher) Implements IEndpointBehavior.ApplyDispatchBehavior
             For Each Operation In Dispatcher.DispatchRuntime.Operations
-                Operation.Invoker = New Answering(Me, Endpoint.Contract.ContractType.GetMethod(Operation.Name))
+                Operation.Invoker = New Answering(Me, Endpoint.Contract.Operations.Find(Operation.Name).SyncMethod)
             Next
         End Sub
 

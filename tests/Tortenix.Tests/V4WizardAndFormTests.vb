@@ -1,0 +1,227 @@
+Imports Xunit
+Imports System.ComponentModel
+Imports System.IO
+Imports System.Reflection
+Imports System.Runtime.Remoting.Messaging
+Imports System.Runtime.Remoting.Proxies
+Imports System.Windows.Forms
+Imports Tortenix.CoreV4
+Imports Tortenix.DataObject
+Imports Tortenix.DataObject.Models
+Imports Tortenix.Manager.DataObject
+
+''' <summary>
+''' V4 forms under Windows Forms as the program opens them: record cards as
+''' PluginDefinition.DisplayForms opens them from the console's list (Properties, the record and
+''' the console's list), frmExternalSync as it shows it, and the Insight wizards (046's report
+''' wizard, 035's chart wizard) as the analysis opens them, against the V4 data services hosted on
+''' this machine (V4FormSession).
+''' </summary>
+<Collection("V4 data services")>
+Public Class V4WizardAndFormTests
+
+    ''' <summary>The dashboard's plugin, as far as the forms ask it: no communication columns.</summary>
+    Private Class Plugin
+        Inherits RealProxy
+
+        Public Sub New()
+            MyBase.New(GetType(IPluginDefinitionInterface))
+        End Sub
+
+        Public Overrides Function Invoke(Message As IMessage) As IMessage
+            Dim Method = CType(Message, IMethodCallMessage)
+            If Method.MethodName <> NameOf(IPluginDefinitionInterface.GetCommunicationInfo) Then Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
+            Return New ReturnMessage(New List(Of CommunicationInfo), Nothing, 0, Method.LogicalCallContext, Method)
+        End Function
+    End Class
+
+    Private Shared ReadOnly CardServices As (String, String)() = {("UserField", "Dashboard"), ("UserData", "Dashboard"), ("CacheManager", "Dashboard"), ("AuditEntry", "Dashboard"), ("DocumentManager", "Dashboard")}
+
+    Private Shared Function OpenSession(CustomerNo As Integer, FunctionKey As String, FunctionName As String) As V4FormSession
+        Dim Session As New V4FormSession(CustomerNo, FunctionKey, FunctionName)
+        Common.PluginDefinition = CType(New Plugin().GetTransparentProxy, IPluginDefinitionInterface)
+        Return Session
+    End Function
+
+    ''' <summary>Runs Act on the form once it shows (a wizard shows itself modally).</summary>
+    Private Shared Sub WhenShown(Form As Form, Act As Action)
+        AddHandler Form.Shown, Sub() Act()
+    End Sub
+
+    Private Shared Function Toolbars(Form As Form) As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager
+        Return CType(Form.GetType.GetProperty("tbManager", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Form), Infragistics.Win.UltraWinToolbars.UltraToolbarsManager)
+    End Function
+
+    <Fact>
+    Public Sub JobRoleCard_OpenedFromTheConsole_SaveUpdatesItsRowInTheConsolesList()
+        Dim Record As New tblJobRole With {.JobRoleDsc = "Peripatetic Teacher"}
+        Dim Saved As tblJobRole = Nothing
+        Dim Services As New V4FormTests.DataServices
+        Services.Answers("GetJobRole") = Function(Args) If(CType(Args(1), Guid) = Record.JobRole, Record, Nothing)
+        Services.Answers("UpdateJobRole") = Function(Args)
+                                                 Saved = CType(Args(2), tblJobRole)
+                                                 Return Nothing
+                                             End Function
+
+        Using Session As V4FormSession = OpenSession(90421, "JobRole", "Job Roles")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("JobRole", "Education"))
+
+            ' The console's list, the card's record second.
+            Dim Other As New dtoJobRoleLookup With {.ID = Guid.NewGuid, .JobRoleDsc = "Accompanist"}
+            Dim ConsoleList As New BindingList(Of dtoJobRoleLookup) From {Other, New dtoJobRoleLookup With {.ID = Record.JobRole, .JobRoleDsc = Record.JobRoleDsc}}
+            Dim Card As New Tortenix.Dashboard.frmJobRole
+            Try
+                Card.Display(formDisplayType.Properties, Record.JobRole, ConsoleList)
+                Card.Controls.Find("txtJobRole", True).Single.Text = "Head of Strings"
+                Card.tbRecordCardBaseToolBarManager.Tools("Save").PerformClick()
+
+                Assert.Equal("Head of Strings", Saved.JobRoleDsc)
+                Assert.Equal("Head of Strings", ConsoleList(1).JobRoleDsc)
+                Assert.Equal("Accompanist", ConsoleList(0).JobRoleDsc)
+                Assert.Equal(2, ConsoleList.Count)
+            Finally
+                Card.Close()
+                Card.Dispose()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PayScaleCard_OpensWithItsEffectiveDateOnTheHomeTab()
+        Dim Record As New tblPayScale With {.PayScaleDsc = "Main Pay Scale"}
+        Dim Services As New V4FormTests.DataServices
+        Services.Answers("GetPayScale") = Function(Args) If(CType(Args(1), Guid) = Record.PayScale, Record, Nothing)
+
+        Using Session As V4FormSession = OpenSession(90422, "PayScale", "Pay Scales")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("PayScale", "Education"))
+
+            Dim ConsoleList As New BindingList(Of dtoPayScaleLookup) From {New dtoPayScaleLookup With {.ID = Record.PayScale}}
+            Dim Card As New Tortenix.Dashboard.frmPayScale
+            Try
+                Card.Display(formDisplayType.Properties, Record.PayScale, ConsoleList)
+
+                Assert.True(Card.Exists)
+                Assert.Equal("Main Pay Scale", Card.Controls.Find("txtPayScaleDsc", True).Single.Text)
+                Assert.Same(Card.Controls.Find("dtpEffectiveDate", True).Single, Card.tbRecordCardBaseToolBarManager.Tools("PayScale_EffectiveDate").Control)
+            Finally
+                Card.Close()
+                Card.Dispose()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExternalSync_ShowsTheSyncBatches()
+        Dim Batch As New tblExternalSyncBatch With {.BatchNo = 7, .BatchDate = #2026-11-30#}
+        Dim Services As New V4FormTests.DataServices
+        Services.Answers("GetSyncBatch") = Function(Args) New List(Of tblExternalSyncBatch) From {Batch}
+
+        Using Session As V4FormSession = OpenSession(90423, "ExternalSync", "External Sync")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("ExternalSync", "Education"))
+
+            Dim Form As New Tortenix.Dashboard.frmExternalSync
+            Try
+                Form.Show()
+
+                Dim Grid = CType(Form.Controls.Find("dgExternalSync", True).Single, Infragistics.Win.UltraWinGrid.UltraGrid)
+                Assert.Equal(7, CType(Grid.Rows.Single.ListObject, tblExternalSyncBatch).BatchNo)
+            Finally
+                Form.Close()
+                Form.Dispose()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub JobRoleCard_OfALicensedProduct_LoadsWithTheProductsLogo()
+        Dim Record As New tblJobRole With {.JobRoleDsc = "Peripatetic Teacher"}
+        Dim Services As New V4FormTests.DataServices
+        Services.Answers("GetJobRole") = Function(Args) If(CType(Args(1), Guid) = Record.JobRole, Record, Nothing)
+        ' StyleManager writes the product's logos beside 044 from its resources once.
+        Dim Images As New DirectoryInfo(Path.Combine(Path.GetDirectoryName(GetType(StyleManager).Assembly.Location), "Images"))
+        Dim ClearLogos = Sub()
+                             If Images.Exists Then Images.GetFiles("Logo*Quorum.png").ToList.ForEach(Sub(F) F.Delete())
+                         End Sub
+
+        Using Session As V4FormSession = OpenSession(90424, "JobRole", "Job Roles")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("JobRole", "Education"))
+            ClearLogos()
+            ' As the console sets it for a licensed customer (frmConsole.9).
+            Common.Product = New TortenixQuorum
+
+            Dim Card As New Tortenix.Dashboard.frmJobRole
+            Try
+                Card.Display(formDisplayType.Properties, Record.JobRole, New BindingList(Of dtoJobRoleLookup))
+
+                Assert.True(Card.Visible)
+                Assert.Equal("Peripatetic Teacher", Card.Controls.Find("txtJobRole", True).Single.Text)
+                Assert.NotNull(Card.tbRecordCardBaseToolBarManager.Ribbon.ApplicationMenuButtonImage)
+                Assert.True(File.Exists(Path.Combine(Images.FullName, "Logo32Quorum.png")))
+            Finally
+                Card.Close()
+                Card.Dispose()
+                ClearLogos()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReportWizard_ListsTheQuerysColumns_OnlyNumericOnesAsSummaries()
+        Dim Table As New DataTable("Pupils")
+        Table.Columns.Add("Surname", GetType(String))
+        Table.Columns.Add("Lessons", GetType(Integer))
+        Table.Rows.Add("Adams", 12)
+        Dim Available As String() = Nothing
+        Dim Summaries As String() = Nothing
+
+        Dim Wizard As New Tortenix.Insight.frmReportWizard
+        WhenShown(Wizard, Sub()
+                              Available = CType(Wizard.Controls.Find("tvAvailable", True).Single, Infragistics.Win.UltraWinTree.UltraTree).Nodes.Cast(Of Infragistics.Win.UltraWinTree.UltraTreeNode).Select(Function(N) N.Text).ToArray
+                              Summaries = CType(Wizard.Controls.Find("tvAvailableSummaryFields", True).Single, Infragistics.Win.UltraWinTree.UltraTree).Nodes.Cast(Of Infragistics.Win.UltraWinTree.UltraTreeNode).Select(Function(N) N.Text).ToArray
+                              Toolbars(Wizard).Tools("Quit").PerformClick()
+                          End Sub)
+        Try
+            Dim Result = Wizard.NewReport(Nothing, New DataTable, Table.DefaultView, "Pupil - Lessons", "SELECT Surname, Lessons FROM Pupils")
+
+            Assert.Equal(DialogResult.Cancel, Result)
+            Assert.Equal({"Lessons", "Surname"}, Available)
+            Assert.Equal({"Lessons"}, Summaries)
+        Finally
+            Wizard.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ChartWizard_MakesAColumnChartFromATwoRowTable()
+        Dim Table As New DataTable("Instruments")
+        Table.Columns.Add("Instrument", GetType(String))
+        Table.Columns.Add("Pupils", GetType(Integer))
+        Table.Rows.Add("Violin", 14)
+        Table.Rows.Add("Cello", 6)
+        Dim Chart As New Tortenix.Insight.Chart.AnalysisChart
+        Chart.ChartControl.ChartType = Infragistics.UltraChart.Shared.Styles.ChartType.ColumnChart
+
+        Dim Wizard As New Tortenix.Insight.Chart.frmChartWizard
+        WhenShown(Wizard, Sub() Toolbars(Wizard).Tools("CreateChart").PerformClick())
+        Try
+            Assert.Equal(DialogResult.OK, Wizard.Display(Table.DefaultView, Chart, True))
+
+            Assert.Equal(Infragistics.UltraChart.Shared.Styles.ChartType.ColumnChart, Chart.ChartControl.ChartType)
+            Assert.Equal({"Instrument", "Pupils"}, Chart.Columns.Select(Function(C) C.ColumnName))
+            Dim Data = CType(Chart.ChartControl.DataSource, DataTable)
+            ' One row a label, in the label's order.
+            Assert.Equal({"Cello", "Violin"}, Data.Rows.Cast(Of DataRow).Select(Function(R) R("Instrument")))
+            Assert.Equal({6, 14}, Data.Rows.Cast(Of DataRow).Select(Function(R) CInt(R("Pupils"))))
+            ' The column chart's options: the legend and the series labels shown.
+            Assert.True(Chart.ChartControl.Legend.Visible)
+        Finally
+            Wizard.Dispose()
+            Chart.Dispose()
+        End Try
+    End Sub
+
+End Class
