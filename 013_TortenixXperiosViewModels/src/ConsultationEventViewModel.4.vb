@@ -339,33 +339,6 @@ Partial Public Class ConsultationEventViewModel
 
 #Region "Async Replacements for Synchronous .NET methods"
     ''' <summary>
-    ''' Replacement for Initialise() which allows async server operations to take place
-    ''' </summary>
-    ''' <returns></returns>
-    Public Overrides Async Function InitialiseDataloadAsync() As Task(Of ServerReplyContext)
-        Return Await MyBase.InitialiseDataloadAsync()
-    End Function
-
-    ''' <summary>
-    ''' Replacement for OKToSave() which allows async server operations to take place
-    ''' </summary>
-    ''' <returns></returns>
-    Public Overrides Async Function OKToSaveAsync() As Task(Of ServerReplyContext)
-        Return Await MyBase.OKToSaveAsync()
-    End Function
-
-
-    ''' <summary>
-    ''' Replacement for ProcessCommand() which allows async server operations to take place 
-    ''' </summary>
-    ''' <param name="Param"></param>
-    ''' <returns></returns>
-    Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)
-        Return Await MyBase.ProcessCommandAsync(Param)
-    End Function
-
-
-    ''' <summary>
     ''' Replacement for GetItem() allows async server operations to take place 
     ''' </summary>
     ''' <returns></returns>
