@@ -8,44 +8,6 @@ Partial Public Class DLAdjustmentViewModel
 
 #Region "IDataErrorInfo"
 
-    ''' <summary>
-    ''' Every field handled here is either read-only or hidden, so none of them can be edited on
-    ''' this screen. Other properties return Notspecified.
-    ''' </summary>
-    Public Overrides Function UserCodeCheckVisibility(PropertyName As String) As TortenixCoreEnums.CheckVisibilityEnum
-        Select Case PropertyName
-            Case "Subsidy"
-                ' The subsidy stays visible when no subsidy is chosen, provided
-                ' AllowSubsidyValueEdit is set.
-                Return If(Me.AllowSubsidyValueEdit OrElse Me.Subsidy.HasValue, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly, TortenixCoreEnums.CheckVisibilityEnum.Hidden)
-            Case "DiscountCodeID"
-                Return If(Me.DiscountCodeAmt = 0, TortenixCoreEnums.CheckVisibilityEnum.Hidden, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly)
-            Case "Remission"
-                ' Remission is hidden if there is no lookup list, remission is not in use, or no
-                ' remission is chosen.
-                Return If(Me.RemissionLK Is Nothing OrElse Me.RemissionLK.Count = 0 OrElse Not XperiosViewModel.CurrentConfiguration.UseRemission, TortenixCoreEnums.CheckVisibilityEnum.Hidden, If(Me.Remission.HasValue = False, TortenixCoreEnums.CheckVisibilityEnum.Hidden, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly))
-            Case "SiblingDiscountValue"
-                ' A sibling discount of type "N" is hidden even when its value is not zero.
-                Return If(Me.SiblingDiscount = 0, TortenixCoreEnums.CheckVisibilityEnum.Hidden, If(XperiosViewModel.CurrentConfiguration.SiblingDiscountType = "N", TortenixCoreEnums.CheckVisibilityEnum.Hidden, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly))
-            Case "MultiDiscount"
-                Return If(Me.MultiDiscount = 0, TortenixCoreEnums.CheckVisibilityEnum.Hidden, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly)
-            Case "Bursary1"
-                Return If(Me.BursaryLK Is Nothing OrElse Me.BursaryLK.Count = 0 OrElse Not XperiosViewModel.CurrentConfiguration.UseBursary, TortenixCoreEnums.CheckVisibilityEnum.Hidden, If(Me.Bursary1Amt = 0, TortenixCoreEnums.CheckVisibilityEnum.Hidden, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly))
-            Case "Bursary2"
-                Return If(Me.BursaryLK Is Nothing OrElse Me.BursaryLK.Count = 0 OrElse Not XperiosViewModel.CurrentConfiguration.UseBursary, TortenixCoreEnums.CheckVisibilityEnum.Hidden, If(Me.Bursary2Amt = 0, TortenixCoreEnums.CheckVisibilityEnum.Hidden, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly))
-            Case "VATValue", "VATRate", "VATCode"
-                Return If(Not XperiosViewModel.CurrentConfiguration.UseVAT, TortenixCoreEnums.CheckVisibilityEnum.Hidden, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly)
-            Case "GoodsValue"
-                Return If(Not XperiosViewModel.CurrentConfiguration.UseVAT, TortenixCoreEnums.CheckVisibilityEnum.Hidden, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly)
-            Case "SourceID"
-                Return If(Bootstrapper.InShowIDsMode = True, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly, TortenixCoreEnums.CheckVisibilityEnum.Hidden)
-            Case "CreditReason"
-                Return If(Me.AvailableCreditReasonLK IsNot Nothing AndAlso Me.AvailableCreditReasonLK.Count > 0, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly, TortenixCoreEnums.CheckVisibilityEnum.Hidden)
-        End Select
-
-        Return TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-    End Function
-
 #End Region
 
 #Region "Methods"

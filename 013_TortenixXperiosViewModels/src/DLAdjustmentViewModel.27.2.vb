@@ -152,15 +152,63 @@ Partial Public Class DLAdjustmentViewModel
         Return Await EnsureItemLoadedAsync()
     End Function
 
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+    Public Overrides Async Function GetItemAsync(Optional pIncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 
-        'Load the item only if it is not already loaded
-        If Me.ItemModel IsNot Nothing Then Return (New ServerReplyContext)
+        'Retrieve the current item
+        Dim lServerReply = Await Me.GetItemAsync(Me.TransID, pIncludeDependantsMask)
 
-        'Retrieve item
-        Dim lServerReply = Await Me.GetItemAsync(0)
+        Return lServerReply
 
-        Return (lServerReply)
+    End Function
+
+    Public Overrides Async Function GetItemAsync(pTransID As System.Guid, Optional pIncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
+
+        Me.IncludeDependantsMask = pIncludeDependantsMask
+
+        If Not Await Me.UpdateRequiredAsync() Then Return New ServerReplyContext
+
+        ' Lookups are loaded here only when the item has no parent collection.
+        If Me.ParentCollection Is Nothing Then
+            Me.LookupsLoaded = Await Me.LoadLookupsAsync()
+        End If
+
+        Me.BeforeGetItem()
+
+        Dim lServerReply = Await New DLAdjustmentProxy(Me.UseMaster, False).GetDLAdjustmentModelAsync(pTransID)
+
+        If lServerReply.Success Then
+
+            ' A successful call that returns no model is turned into a not-found failure, and
+            ' ItemModel is left unchanged.
+            If lServerReply.Model Is Nothing Then
+                lServerReply.ResultInformation = ""
+                lServerReply.Success = False
+                lServerReply.ErrorContext = New ErrorContext(String.Format("DLAdjustment with ID {0} not found", pTransID), "", "")
+                Return lServerReply.ToServerReplyContext()
+            End If
+
+            Me.ItemModel = lServerReply.Model
+
+            Await Me.LoadLinkedTablesAsync()
+
+            Await Me.AfterGetItemAsync()
+
+            ' This is cleared last, so values assigned while loading linked tables and in
+            ' AfterGetItemAsync do not leave the item marked as modified.
+            Me.Modified = False
+
+        End If
+
+        Return lServerReply.ToServerReplyContext()
+
+    End Function
+
+    ''' <summary>
+    ''' Adjustments load no linked tables, and the caller ignores the reply.
+    ''' </summary>
+    Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
+
+        Return Await Task.FromResult(New ServerReplyContext)
 
     End Function
 

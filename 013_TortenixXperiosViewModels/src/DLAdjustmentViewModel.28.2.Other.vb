@@ -80,6 +80,81 @@ Partial Public Class DLAdjustmentViewModel
 
 	End Function
 
+	''' <summary>
+	''' Updates the LK data in this <see cref="DLAdjustmentViewModel"/>,
+	''' synchronising the DL_Adjustment between environments.
+	''' </summary>
+	''' <param name="Proxy">The proxy used to update the DL_Adjustment.</param>
+	Private Async Function UpdateLKDataAsync(Proxy As DLAdjustmentProxy) As Task
+
+		' Added or changed rows send a full snapshot built from this view model's current values,
+		' while deleted rows send only TransID. A row that is neither sends nothing.
+		If ItemModel.WasAddedOrModified() Then
+
+			' Copy the DL_Adjustment to be synchronised
+			Dim SyncModel As New DLAdjustmentModel With {
+				.TransID = Me.TransID,
+				.TransNo = Me.TransNo,
+				.TransType = Me.TransType,
+				.TransDate = Me.TransDate,
+				.Debtor = Me.Debtor,
+				.Status = Me.Status,
+				.AcademicYear = Me.AcademicYear,
+				.AcademicYearTerm = Me.AcademicYearTerm,
+				.InvoiceTransID = Me.InvoiceTransID,
+				.Tags = Me.Tags,
+				.CreatedBy = Me.CreatedBy,
+				.AuthorisedDate = Me.AuthorisedDate,
+				.AuthorisedBy = Me.AuthorisedBy,
+				.CreditReason = Me.CreditReason,
+				.VATCode = Me.VATCode,
+				.VATRate = Me.VATRate,
+				.Cost = Me.Cost,
+				.Subsidy = Me.Subsidy,
+				.SubsidyAmt = Me.SubsidyAmt,
+				.SubsidyTransLineID = Me.SubsidyTransLineID,
+				.Bursary1 = Me.Bursary1,
+				.Bursary2 = Me.Bursary2,
+				.Bursary1Amt = Me.Bursary1Amt,
+				.Bursary2Amt = Me.Bursary2Amt,
+				.Remission = Me.Remission,
+				.RemissionAmt = Me.RemissionAmt,
+				.DiscountCodeID = Me.DiscountCodeID,
+				.DiscountCodeAmt = Me.DiscountCodeAmt,
+				.DiscountDsc = Me.DiscountDsc,
+				.SiblingDiscountType = Me.SiblingDiscountType,
+				.SiblingDiscountValue = Me.SiblingDiscountValue,
+				.SiblingDiscount = Me.SiblingDiscount,
+				.MultiDiscountType = Me.MultiDiscountType,
+				.MultiDiscountValue = Me.MultiDiscountValue,
+				.MultiDiscount = Me.MultiDiscount,
+				.Discount = Me.Discount,
+				.GoodsValue = Me.GoodsValue,
+				.VATValue = Me.VATValue,
+				.Narrative = Me.Narrative,
+				.LedgerCode = Me.LedgerCode,
+				.AdjReason = Me.AdjReason,
+				.ServiceType = Me.ServiceType,
+				.SourceType = Me.SourceType.Value,
+				.SourceID = Me.SourceID,
+				.ActivityRate = Me.ActivityRate,
+				.PupilID = Me.PupilID,
+				.Reference = Me.Reference
+			}
+
+			' The same proxy, built with this view model's UseMaster setting, copies the snapshot
+			' to the master environment.
+			Await Proxy.UpdateDLAdjustmentToSyncAsync(True, SyncModel)
+
+		ElseIf ItemModel.WasDeleted() Then
+
+			' Only the key is needed to remove the row from the master environment.
+			Await Proxy.DeleteDLAdjustmentToSyncAsync(True, Me.TransID)
+
+		End If
+
+	End Function
+
 	Protected Overrides Async Function PopulateLookupsAsync() As Task(Of Boolean)
 
 #Region " Base Lookups "

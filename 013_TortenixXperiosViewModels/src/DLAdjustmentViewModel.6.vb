@@ -248,38 +248,20 @@ Partial Public Class DLAdjustmentViewModel
 #Region "Public Functions"
 
     ''' <summary>
-    ''' Gets the item, re-initialising the view model if the item is already loaded.
+    ''' To be called by anything wanting to guarantee that the item is loaded
     ''' </summary>
-    ''' <returns>An indication of the success of the operation</returns>
-    Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
+    Public Shadows Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
         Dim result As ServerReplyContext = Nothing
-        ' if we have a valid model already?
-        If Me.ItemModel IsNot Nothing Then
-            ' Re-initialising here rebuilds the view model over the existing item instead of
-            ' fetching it again, and IncludeDependantsMask is not used on this path.
-            result = New ServerReplyContext
-            Me.InitialiseViewModel()
-            Return result
-        End If
-        ' perform the default internal call
-        Result = Await MyBase.GetItemAsync(IncludeDependantsMask)
-        Return result
-    End Function
 
-    ''' <summary>
-    ''' Gets the item with the given ID, re-initialising the view model if the item is already loaded.
-    ''' </summary>
-    ''' <returns>An indication of the success of the operation</returns>
-    Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-        Dim result As ServerReplyContext = Nothing
-        ' if we have a valid model already?
+        ' Unlike GetItemAsync, a loaded item is reported as success without re-initialising the
+        ' view model. Because this method Shadows rather than overrides, a call made through a
+        ' base-class reference runs the base version instead.
         If Me.ItemModel IsNot Nothing Then
-            result = New ServerReplyContext
-            Me.InitialiseViewModel()
+            result = ServerReplyContext.Successful
             Return result
         End If
-        ' perform the default internal call
-        Result = Await MyBase.GetItemAsync(ID, IncludeDependantsMask)
+
+        result = Await GetItemAsync()
         Return result
     End Function
 
@@ -289,15 +271,6 @@ Partial Public Class DLAdjustmentViewModel
         ' re-initialises, so no server call is made.
         Result = Await Me.GetItemAsync(Me.ID)
         Return Result
-    End Function
-
-    ''' <summary>
-    ''' Simply calls the read only collection base method
-    ''' </summary>
-    Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-        Dim result As ServerReplyContext
-        result = Await Me.GetLinkedTablesAsync
-        Return result
     End Function
 
     '''<inheritdoc/>

@@ -53,7 +53,15 @@ Partial Public Class DLJournalViewModel
 
 #Region " GetLinkedTablesAsync "
 
+    ''' <summary>
+    ''' Exposes the protected load to friend callers with the same result and gate.
+    ''' </summary>
+    Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
 
+        Dim Ret = Await LoadLinkedTablesAsync()
+        Return Ret
+
+    End Function
 
 #End Region
 
@@ -73,6 +81,16 @@ Partial Public Class DLJournalViewModel
 
 #Region " LoadLookupsAsync "
 
+    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
+
+        '' 1. Create Tasks
+        Dim AcademicYearLKTask As Task(Of List(Of LKAcademicYearViewModel)) = Nothing
+        Dim AcademicYearTermLKTask As Task(Of List(Of LKAcademicYearTermViewModel)) = Nothing
+        '' 2. Populate Tasks
+        '' 3. Exec Tasks
+        '' 4. Return Status
+
+    End Function
 
 #End Region
 

@@ -802,10 +802,6 @@ Partial Public Class DLJournalViewModel
 	End Function
 
 
-	Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
-		Return Await LoadLinkedTablesAsync()
-	End Function
-
 	''' <summary>
 	''' This entry has no linked tables, so the load always reports success.
 	''' </summary>
@@ -863,14 +859,6 @@ Partial Public Class DLJournalViewModel
 
 
 	End Sub
-
-
-	Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-		' This entry loads no lookups, so the call always succeeds.
-		Return True
-
-
-	End Function
 
 
 #End Region

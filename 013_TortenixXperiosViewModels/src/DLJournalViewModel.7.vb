@@ -99,12 +99,15 @@ Partial Public Class DLJournalViewModel
     End Property
 
     ''' <summary>
-    ''' The loader reuses the cached invoice while its ID matches InvoiceTransID; a failed load
-    ''' keeps the earlier one. Until it completes, every InvoiceTransID_ getter falls back to its
-    ''' empty value.
+    ''' The load runs only while the lookup is Nothing, so repeated calls reuse the loaded invoice.
+    ''' If the load itself yields Nothing, the next call tries again. Until it completes, every
+    ''' InvoiceTransID_ getter falls back to its empty value. The held lookup is read from its
+    ''' field: the property's getter starts this method while it is Nothing.
     ''' </summary>
     Public Async Function EnsureInvoiceTransID_DLInvoiceLKLoadedAsync() As Task
-        Await LoadInvoiceTransID_DLInvoiceLKAsync()
+        If m_InvoiceTransID_DLInvoiceLK Is Nothing Then
+            Me.InvoiceTransID_DLInvoiceLK = Await Me.EnsureLookupDetailLoadedAsync(Of LKDLInvoiceViewModel)(NameOf(InvoiceTransID_DLInvoiceLK))
+        End If
     End Function
     <VSEditor("tblDLInvoice", "TransNo")>
     Public ReadOnly Property InvoiceTransID_TransNo() As Integer

@@ -43,4 +43,17 @@ Partial Public Class DLJournalViewModel
         End If
     End Function
 
+    ''' <summary>
+    ''' The lookup of that name, loaded through its loader (LoadInvoiceTransID_DLInvoiceLKAsync for
+    ''' InvoiceTransID_DLInvoiceLK): Nothing when the load failed or the name has no loader.
+    ''' </summary>
+    Private Async Function EnsureLookupDetailLoadedAsync(Of T As Class)(LookupName As String) As Task(Of T)
+        Select Case LookupName
+            Case NameOf(InvoiceTransID_DLInvoiceLK)
+                Await LoadInvoiceTransID_DLInvoiceLKAsync()
+                Return TryCast(m_InvoiceTransID_DLInvoiceLK, T)
+        End Select
+        Return Nothing
+    End Function
+
 End Class

@@ -4,14 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class DLReceiptViewModel
 
-    Public Async Function UpdateLKDataAsync(DLReceiptProxy As DLReceiptProxy) As Task
-        ' Reads this receipt's lookup row again through the given proxy; after a failed read the
-        ' lookup keeps its old row.
-        If Me.LKDLReceiptViewModel Is Nothing Then Me.InitLookupViewModel()
-        Dim Reply = Await DLReceiptProxy.DLReceiptLookupItemAsync(Me.TransID)
-        If Reply.Success Then Me.LKDLReceiptViewModel.LKDLReceiptModel = Reply.Model
-    End Function
-
     Protected Overrides Sub InitLookupViewModel()
         ' The lookup view model starts with an empty model until its row is read.
         Dim lookupVM As New LKDLReceiptViewModel With {
@@ -20,16 +12,6 @@ Partial Public Class DLReceiptViewModel
 
         Me.LKViewModel = lookupVM
     End Sub
-
-    ''' <summary>
-    ''' The common lookups come from the base class. This receipt screen adds no lookups of its own.
-    ''' </summary>
-    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-        ' Call base class to handle common lookup stuff
-        Await MyBase.LoadLookupsAsync()
-
-        Return True
-    End Function
 
 #Region "Lookup Code"
 

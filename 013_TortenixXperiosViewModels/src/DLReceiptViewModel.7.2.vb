@@ -29,6 +29,35 @@ Partial Public Class DLReceiptViewModel
 
 
 
+    Private Async Function UpdateLKDataAsync(ByVal proxy As DLReceiptProxy) As Task
+        ' Added or modified receipts send a full copy and deleted ones send only TransID. A
+        ' receipt in neither state sends nothing.
+        If ItemModel.WasAddedOrModified() Then
+
+            Dim syncModel = New DLReceiptModel With {
+                .TransID = Me.TransID,
+                .TransNo = Me.TransNo,
+                .TransDate = Me.TransDate,
+                .TransValue = Me.TransValue,
+                .ReceiptType = Me.ReceiptType.Value,
+                .Status = Me.Status,
+                .Narrative = Me.Narrative,
+                .ChequeNo = Me.ChequeNo,
+                .Debtor = Me.Debtor,
+                .InvoiceTransID = Me.InvoiceTransID,
+                .CardTransaction = Me.CardTransaction,
+                .PaySlipNo = Me.PaySlipNo,
+                .PaySlipDate = Me.PaySlipDate,
+                .AcademicYear = Me.AcademicYear
+            }
+
+            Await proxy.UpdateDLReceiptToSyncAsync(True, syncModel)
+
+        ElseIf ItemModel.WasDeleted() Then
+            Await proxy.DeleteDLReceiptToSyncAsync(True, Me.TransID)
+        End If
+    End Function
+
     Public Overrides Async Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
         Dim serverReplyContext = Await Task.FromResult(New ServerReplyContext)
 

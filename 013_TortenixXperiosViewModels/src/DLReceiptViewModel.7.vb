@@ -40,6 +40,20 @@ Partial Public Class DLReceiptViewModel
     End Function
 
 
+    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
+        Await LoadLookupDataAsync()
+        Me.LookupsLoaded = True
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' The receipt's lookups are its ledger's (ContactLedgerViewModel reads them from the parent
+    ''' collection); the base loads the common ones.
+    ''' </summary>
+    Private Async Function LoadLookupDataAsync() As Task
+        Await MyBase.LoadLookupsAsync()
+    End Function
+
     Public Async Function EnsureLoadedAsync() As Task(Of ServerReplyContext)
         Return Await EnsureItemLoadedAsync()
     End Function
