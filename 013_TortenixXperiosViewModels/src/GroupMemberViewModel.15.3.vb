@@ -433,7 +433,8 @@ Partial Public Class GroupMemberViewModel
     ''' <summary>
     ''' Loads the invited applicant's lookup record for the current InviteAuditionApplicant. It
     ''' returns at once when no ID is set or when the cached record already has that ID. Otherwise
-    ''' it replaces the cached instance with the fetched record.
+    ''' it refills the cached instance in place and creates one only when none exists. Anyone
+    ''' already holding that instance therefore sees the new data once FetchDataFromID completes.
     ''' </summary>
     Public Async Function EnsureInviteAuditionApplicant_AuditionApplicantLKLoadedAsync() As Task
         ' When InviteAuditionApplicant has no value, this comparison yields Nothing, which the If
@@ -443,7 +444,10 @@ Partial Public Class GroupMemberViewModel
                m_InviteAuditionApplicant_AuditionApplicantLK.ID = InviteAuditionApplicant Then Return
         If Not InviteAuditionApplicant.HasValue Then Return
 
-        Await InviteAuditionApplicant_LookupAsync()
+        ' When this runs from the getter's background task, the instance is created on that
+        ' thread. The getter's first read has already returned Nothing by then.
+        If m_InviteAuditionApplicant_AuditionApplicantLK Is Nothing Then m_InviteAuditionApplicant_AuditionApplicantLK = New LKAuditionApplicantViewModel()
+        Await m_InviteAuditionApplicant_AuditionApplicantLK.FetchDataFromID(InviteAuditionApplicant)
     End Function
 
     Private m_InviteAuditionApplicant_AuditionApplicantLK As LKAuditionApplicantViewModel = Nothing

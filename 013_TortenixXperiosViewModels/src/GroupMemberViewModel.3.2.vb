@@ -163,4 +163,12 @@ Partial Public Class GroupMemberViewModel
     End Property
 
 
+    Protected Overrides Sub InitLookupViewModel()
+        Dim LKViewModel As New LKGroupMemberViewModel With {
+            .LKGroupMemberModel = New LKGroupMemberModel()
+        }
+        ' This replaces any existing lookup view model with a fresh, empty lookup model.
+        Me.LKViewModel = LKViewModel
+    End Sub
+
 End Class

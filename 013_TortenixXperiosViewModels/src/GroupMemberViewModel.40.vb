@@ -366,32 +366,6 @@ Partial Public Class GroupMemberViewModel
         Return False
     End Function
 
-    Public Overrides Function UserCodeCheckVisibility(PropertyName As String) As TortenixCoreEnums.CheckVisibilityEnum
-
-
-        ' Fields are editable only while adding, in offer mode, or when the collection is in
-        ' EditDetail or AddPupil mode. Everywhere else the cases below show them read-only.
-        Dim localDisplayMode As Boolean = DisplayMode = IPupilActivityViewModel.DisplayModeEnum.AddActivity OrElse DisplayMode = IPupilActivityViewModel.DisplayModeEnum.OfferMode OrElse ParentCollection.PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.EditDetail OrElse ParentCollection.PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.AddPupil
-
-
-        Select Case PropertyName
-            Case NameOf(Part)
-                ' Group settings win over mode: with parts turned off the field is hidden even
-                ' while adding.
-                Return If(Not GroupID_UsePart, TortenixCoreEnums.CheckVisibilityEnum.Hidden, If(localDisplayMode, TortenixCoreEnums.CheckVisibilityEnum.Visible, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly))
-            Case NameOf(Subject)
-                Return If(localDisplayMode, TortenixCoreEnums.CheckVisibilityEnum.Visible, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly)
-            Case NameOf(MemberNo)
-                Return If(Not GroupID_UseMemberNo, TortenixCoreEnums.CheckVisibilityEnum.Hidden, If(localDisplayMode, TortenixCoreEnums.CheckVisibilityEnum.Visible, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly))
-            Case NameOf(ShareContactInfo)
-                ' When the group requests contact sharing, this field is read-only in every mode,
-                ' including the editable ones.
-                Return If(GroupID_RequestShareContactInfo, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly, If(localDisplayMode, TortenixCoreEnums.CheckVisibilityEnum.Visible, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly))
-            Case Else
-                Return MyBase.UserCodeCheckVisibility(PropertyName)
-        End Select
-    End Function
-
     Public Overrides Async Function BeforeUpdateUserCodeAsync() As Task(Of ServerReplyContext)
 
         ' Always reports success, so this class adds no checks of its own before an update.

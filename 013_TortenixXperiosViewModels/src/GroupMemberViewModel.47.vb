@@ -215,6 +215,31 @@ Partial Public Class GroupMemberViewModel
         End Select
     End Function
 
+    Public Overrides Function UserCodeCheckVisibility(PropertyName As String) As TortenixCoreEnums.CheckVisibilityEnum
+        ' Fields are editable while adding, offering, editing detail or adding a pupil. Outside
+        ' these modes they are read-only.
+        Dim AddMode = (Me.DisplayMode = IPupilActivityViewModel.DisplayModeEnum.AddActivity OrElse Me.DisplayMode = IPupilActivityViewModel.DisplayModeEnum.OfferMode OrElse Me.ParentCollection.PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.EditDetail OrElse Me.ParentCollection.PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.AddPupil)
+
+        Select Case PropertyName
+            Case "Part"
+                ' Part is hidden when the group does not use parts, even in add mode.
+                If Me.GroupID_UsePart = False Then Return TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Return If(AddMode, TortenixCoreEnums.CheckVisibilityEnum.All, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly)
+            Case "Subject"
+                Return If(AddMode, TortenixCoreEnums.CheckVisibilityEnum.All, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly)
+            Case "MemberNo"
+                ' MemberNo is hidden when the group does not use member numbers, even in add mode.
+                If Me.GroupID_UseMemberNo = False Then Return TortenixCoreEnums.CheckVisibilityEnum.Hidden
+
+                Return If(AddMode, TortenixCoreEnums.CheckVisibilityEnum.All, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly)
+            Case "ShareContactInfo"
+                ' When the group requests contact sharing, the flag is read-only in every mode.
+                Return If(Me.GroupID_RequestShareContactInfo = True, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly, If(AddMode, TortenixCoreEnums.CheckVisibilityEnum.All, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly))
+            Case Else
+                Return MyBase.UserCodeCheckVisibility(PropertyName)
+        End Select
+    End Function
+
     ''' <summary>
     ''' The base handling runs first; the dependent updates below come after it.
     ''' </summary>

@@ -249,16 +249,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region "Lookups"
 
-    ''' <summary>
-    ''' Replaces any lookup view model already held, including one passed to the constructor, with a
-    ''' new one over a new model.
-    ''' </summary>
-    Protected Overrides Sub InitLookupViewModel()
-        Dim VM As LKGroupMemberViewModel = New LKGroupMemberViewModel
-        VM.LKGroupMemberModel = New LKGroupMemberModel
-        LKViewModel = VM
-    End Sub
-
     Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
         Await MyBase.LoadLookupsAsync()
     End Function

@@ -394,4 +394,18 @@ Public Class LKAuditionApplicantViewModel
        End Function
 
 
+       ''' <summary>
+       ''' Reads the applicant of that ID into this lookup, in place of whatever it held; a failed
+       ''' read is shown and leaves the lookup as it was.
+       ''' </summary>
+       Public Async Function FetchDataFromID(ID As Guid?) As Task
+           If Not ID.HasValue Then Return
+           Dim result = Await New DataProxy.AuditionApplicantProxy().AuditionApplicantLookupItemAsync(ID.Value)
+           If Not result.Success Then
+               BaseViewModel.DisplayErrorMessage("Lookup AuditionApplicant", result.ErrorContext, Nothing)
+               Return
+           End If
+           LKAuditionApplicantModel = result.Model
+       End Function
+
    End Class

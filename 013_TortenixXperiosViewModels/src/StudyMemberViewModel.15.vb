@@ -19,30 +19,6 @@ Partial Public Class StudyMemberViewModel
 #Region "Create,Update,Delete"
 
 
-    Protected Overrides Async Function UpdateAsync() As Task(Of ServerReplyContext)
-
-        ' A reply whose Success is false stops the update before anything is sent to the proxy.
-        Dim result = Await BeforeUpdateUserCodeAsync()
-        If Not result.Success Then Return result
-
-        Dim proxy As New DataProxy.StudyMemberProxy(UseMaster, False)
-        result = Await proxy.UpdateStudyMemberModelAsync(ItemModel)
-        If Not result.Success Then Return result
-
-        result = Await AfterUpdateUserCodeAsync()
-        If Not result.Success Then Return result
-
-        ' Cleared only after the save and the after-update hook both succeed; any earlier failure
-        ' returns with Modified still True.
-        Modified = False
-
-        ' Runs after Modified is cleared, and its outcome does not change the returned result.
-        Await UpdateLKDataAsync(proxy)
-
-        Return result
-
-    End Function
-
 #End Region
 
 #Region "Load master data code"

@@ -70,6 +70,44 @@ Partial Public Class StudyMemberViewModel
         Return Await Task.FromResult(New ServerReplyContext())
     End Function
 
+    Protected Overrides Async Function UpdateAsync() As Task(Of ServerReplyContext)
+        Dim Result As ServerReplyContext
+        Dim Proxy As StudyMemberProxy
+
+        Result = Await Me.BeforeUpdateUserCodeAsync()
+        If Result.Success = True Then
+
+            Proxy = New StudyMemberProxy(Me.UseMaster, False)
+            Result = Await Proxy.UpdateStudyMemberModelAsync(Me.ItemModel)
+            If Result.Success = True Then
+
+                Result = Await Me.AfterUpdateUserCodeAsync()
+                If Result.Success = True Then
+                    MyBase.Modified = False
+
+                    ' Sync runs only after both the server update and the after-update hook
+                    ' succeed, and its outcome does not change Result.
+                    Await Me.UpdateLKDataAsync(Proxy)
+                End If
+
+            End If
+        End If
+
+        Return Result
+    End Function
+
+    Protected Async Function UpdateLKDataAsync(Proxy As StudyMemberProxy) As Task
+        If Me.ItemModel.WasAddedOrModified() = True Then
+            ' Added or modified is checked first, so a deletion is sent only when neither
+            ' holds.
+            Dim model As StudyMemberModel = New StudyMemberModel() With {.StudyMember = Me.StudyMember, .Study = Me.Study, .PupilID = Me.PupilID, .Debtor = Me.Debtor, .ApplicationRef = Me.ApplicationRef, .Status = Me.Status, .AuditionApplicant = Me.AuditionApplicant, .Notes = Me.Notes, .LeaveRequestDate = Me.LeaveRequestDate, .LeaveRequestInfo = Me.LeaveRequestInfo, .LeaveReason = Me.LeaveReason, .LeaveReasonInfo = Me.LeaveReasonInfo, .FinishDate = Me.FinishDate, .InvoiceTransID = Me.InvoiceTransID, .VATCode = Me.VATCode, .VATRate = Me.VATRate, .OfferDate = Me.OfferDate, .InviteDate = Me.InviteDate, .AcceptDate = Me.AcceptDate, .OfferInfo = Me.OfferInfo, .ChangeRequestDate = Me.ChangeRequestDate, .ChangeRequestInfo = Me.ChangeRequestInfo, .PreviousStudyMember = Me.PreviousStudyMember, .Tags = Me.Tags}
+
+            Await Proxy.UpdateStudyMemberToSyncAsync(True, model)
+        ElseIf Me.ItemModel.WasDeleted() Then
+            Await Proxy.DeleteStudyMemberToSyncAsync(True, Me.StudyMember)
+        End If
+    End Function
+
 
 
 

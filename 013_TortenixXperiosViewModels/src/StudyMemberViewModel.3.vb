@@ -311,9 +311,6 @@ Partial Public Class StudyMemberViewModel
         Return Await MyBase.SaveDataAsync()
     End Function
 
-    Public Async Function UpdateLKDataAsync(StudyMemberProxy As StudyMemberProxy) As Task
-    End Function
-
     Protected Overrides Sub InitLookupViewModel()
         ' The lookup starts with an empty model; this is the object LKStudyMemberViewModel
         ' casts back to.
@@ -329,8 +326,6 @@ Partial Public Class StudyMemberViewModel
 
 #Region "boo_AuditionApplicant_AuditionApplicantLK"
 
-    Public Async Function EnsureAuditionApplicant_AuditionApplicantLKLoadedAsync() As Task
-    End Function
 #Region "Lookup Data Properties for AuditionApplicant_AuditionApplicantLK"
 
     '''<summary>

@@ -52,27 +52,6 @@ Partial Public Class StudyMemberViewModel
 #End Region
 #Region " Ensure Loaded : DLInvoiceLK "
 
-    ''' <summary>
-    ''' Each InvoiceTransID_ getter below reads InvoiceTransID_DLInvoiceLK and falls back to a
-    ''' default while it is Nothing. This fetches the invoice lookup for the current
-    ''' InvoiceTransID when none is cached or the cached one belongs to another ID.
-    ''' </summary>
-    Public Async Function EnsureInvoiceTransID_DLInvoiceLKLoadedAsync() _
-                    As Task
-
-        If m_InvoiceTransID_DLInvoiceLK Is Nothing OrElse m_InvoiceTransID_DLInvoiceLK.ID <> InvoiceTransID Then
-            Dim _Reply = Await New DataProxy.DLInvoiceProxy(UseMaster, False).DLInvoiceLookupItemAsync(InvoiceTransID.Value)
-            If Not _Reply.Success Then
-                BaseViewModel.DisplayErrorMessage("Lookup DLInvoice", _Reply.ErrorContext, Nothing)
-                Exit Function
-            End If
-            m_InvoiceTransID_DLInvoiceLK = New LKDLInvoiceViewModel With {.LKDLInvoiceModel = _Reply.Model}
-            RaisePropertyChanged("InvoiceTransID_DLInvoiceLK")
-            LookupPopulated("InvoiceTransID_DLInvoiceLK")
-        End If
-
-    End Function
-
 #End Region
 #Region " Property : TransNo "
 
