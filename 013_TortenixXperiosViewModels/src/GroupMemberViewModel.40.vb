@@ -433,8 +433,11 @@ Partial Public Class GroupMemberViewModel
     Protected Friend Overrides Async Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput))
 
 
-        ' The member lookup must be loaded, because the calculation is delegated to it.
-        Return Await LKGroupMemberViewModel.Recalculate(AcademicYearTerm)
+        ' The member lookup must be loaded, because the calculation is delegated to it. Its fee
+        ' reaches the card as the hire's, study's and tuition's do (CalculationOutput).
+        Dim Reply = Await LKGroupMemberViewModel.Recalculate(AcademicYearTerm)
+        If Reply.Success Then CalculationOutput = Reply.ReplyObject
+        Return Reply
 
     End Function
 
