@@ -1,0 +1,170 @@
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.ViewModels
+Imports Xunit
+
+' The fuller first-commit copies built for issue 31 (the consultation event's save check, the ledger
+' adjustment's load, the study member's save, the journal's invoice lookup, the membership's invitation
+' lookup) and the membership's fee reaching its card (issue 27), each run from 013's view models
+' against the data server's stand-in with the customer's database picked.
+<Collection("LocalDatabase")>
+Public Class FullerCopiesATests
+    Inherits XperiosStandInTests
+
+    Public Sub New()
+        MyBase.New("fullera", 700000)
+    End Sub
+
+    <Fact>
+    Public Async Function ConsultationEventCardRefusesASaveWithNoDescriptionOrSlotLength() As Task
+        Await PickDatabaseAsync()
+        XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel = New DisplayContainerViewModel
+        Dim Card As New ConsultationEventViewModel(Nothing, Nothing)
+        Assert.True((Await Card.ProcessCommandAsync("AddRecord")).CommandProcessed)
+        Card.FromDate = Date.Today.AddDays(7)
+        Card.ToDate = Date.Today.AddDays(14)
+        Card.TimeSlotDuration = 10
+
+        Dim Refused = Await Card.ProcessCommandAsync("SaveRecord")
+        Assert.False(Refused.Success)
+        Assert.Equal("Please provide a Description for this consultation", Refused.ErrorContext.Message)
+        Card.ConsultationEventDsc = "Parents' evening"
+        Card.TimeSlotDuration = 0
+        Refused = Await Card.ProcessCommandAsync("SaveRecord")
+        Assert.Equal("Please provide a value for the duration of each time slot", Refused.ErrorContext.Message)
+        Using Proxy As New ConsultationEventProxy
+            Assert.Null((Await Proxy.GetConsultationEventModelAsync(Card.ConsultationEvent, 0)).Model)
+        End Using
+
+        Card.TimeSlotDuration = 10
+        Dim Saved = Await Card.ProcessCommandAsync("SaveRecord")
+        Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        Using Proxy As New ConsultationEventProxy
+            Assert.Equal("Parents' evening", (Await Proxy.GetConsultationEventModelAsync(Card.ConsultationEvent, 0)).Model.ConsultationEventDsc)
+        End Using
+    End Function
+
+    <Fact>
+    Public Async Function MembershipFeeReachesItsCardAfterAFieldChange() As Task
+        Await PickDatabaseAsync()
+        Dim Year = Guid.NewGuid
+        Dim Rate As New ActivityRateModel With {.ActivityRateDsc = "Choir", .ActivityRateType = "G"}
+        Using Proxy As New ActivityRateProxy
+            Assert.True((Await Proxy.UpdateActivityRateModelAsync(Rate)).Success)
+        End Using
+        Using Proxy As New ActivityRateChargeProxy
+            Assert.True((Await Proxy.UpdateActivityRateChargeModelAsync(New ActivityRateChargeModel With {.ActivityRate = Rate.ActivityRate, .AcademicYear = Year, .Charge = 40D})).Success)
+        End Using
+        Dim Start As New Date(2025, 9, 1)
+        Dim Member As New GroupMemberViewModel(Nothing, False, New GroupMemberModel With {.AcademicYear = Year, .StartDate = Start, .ActivityRate = Rate.ActivityRate},
+            New LKGroupMemberViewModel With {.LKGroupMemberModel = New LKGroupMemberModel With {.GroupMemberID = Guid.NewGuid, .AcademicYear = Year, .StartDate = Start, .ActivityRate = Rate.ActivityRate}})
+        Member.PerformCalculationOnChange = True
+
+        Member.Debtor = Guid.NewGuid
+
+        Dim Deadline = Date.Now.AddSeconds(30)
+        Do While Member.CalculationOutput Is Nothing
+            Assert.True(Date.Now < Deadline, "No fee reached the card: " & String.Join("; ", Platform.Errors))
+            Await Task.Delay(50)
+        Loop
+        Assert.Equal(40D, Member.CalculationOutput.FeeApplied)
+        Assert.Equal(40D, Member.NettValue)
+    End Function
+
+    <Fact>
+    Public Async Function LedgerAdjustmentRowLoadsItsStoredAdjustment() As Task
+        Await PickDatabaseAsync()
+        Dim Stored As New DLAdjustmentModel With {.Debtor = Guid.NewGuid, .InvoiceTransID = Guid.NewGuid, .GoodsValue = -20D, .Narrative = "Lesson missed"}
+        Using Proxy As New DLAdjustmentProxy
+            Assert.True((Await Proxy.UpdateDLAdjustmentModelAsync(Stored)).Success)
+        End Using
+        Dim Row As New DLAdjustmentViewModel(Nothing, False, Nothing, New LKDLAdjustmentViewModel With {.LKDLAdjustmentModel = New LKDLAdjustmentModel With {.TransID = Stored.TransID}})
+
+        Dim Loaded = Await Row.EnsureLedgerItemLoadedAsync()
+
+        Assert.True(Loaded.Success, Loaded.ErrorContext?.Message)
+        Assert.Equal(Stored.TransID, Row.ItemModel.TransID)
+        Assert.Equal(-20D, Row.ItemModel.GoodsValue)
+        Assert.Equal("Lesson missed", Row.Narrative)
+    End Function
+
+    <Fact>
+    Public Async Function StudyMemberSavedThroughItsCardIsStoredAndCopiedToTheLocalStore() As Task
+        Await PickDatabaseAsync()
+        Using Proxy As New StudyMemberProxy
+            Assert.True(Proxy.ValidateLocalTable().Success)
+        End Using
+        Dim Member As New StudyMemberViewModel(CType(Nothing, StudyMemberViewModelCollection), False, New StudyMemberModel With {.Study = Guid.NewGuid, .PupilID = Guid.NewGuid, .Status = "A", .Notes = "Grade 3", .VATCode = Guid.NewGuid})
+        Member.ItemModel.MarkAsAdded()
+
+        Dim Saved = Await Member.SaveDataAsync()
+
+        Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        Assert.False(Member.Modified)
+        Using Proxy As New StudyMemberProxy
+            Assert.Equal("Grade 3", (Await Proxy.GetStudyMemberModelAsync(Member.StudyMember)).Model.Notes)
+        End Using
+        Using Conn As New Tortenix.Xperios.Shared.DataProxy.DatabaseConnection
+            Using Read As New Microsoft.Data.Sqlite.SqliteCommand("select Notes from tblStudyMember where StudyMember = @StudyMember", Conn.Connection)
+                Read.Parameters.AddWithValue("@StudyMember", Member.StudyMember.ToString)
+                Assert.Equal("Grade 3", CStr(Read.ExecuteScalar()))
+            End Using
+        End Using
+        Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
+    End Function
+
+    <Fact>
+    Public Async Function JournalLoadsItsInvoiceLookup() As Task
+        Await PickDatabaseAsync()
+        Dim Invoice As New DLInvoiceModel With {.TransNo = 17, .Debtor = Guid.NewGuid, .TransValue = 60, .Status = "N", .InvoiceHeading = "Lessons"}
+        Using Proxy As New DLInvoiceProxy
+            Assert.True(Proxy.ValidateLocalTable().Success)
+            Dim Cached = Await Proxy.UpdateDLInvoiceToSyncAsync(True, Invoice)
+            Assert.True(Cached.Success, Cached.ErrorContext?.Message)
+        End Using
+        Dim Journal As New DLJournalViewModel(Nothing, False, New DLJournalModel With {.InvoiceTransID = Invoice.TransID})
+
+        Await Journal.EnsureInvoiceTransID_DLInvoiceLKLoadedAsync()
+
+        Assert.Equal(17, Journal.InvoiceTransID_TransNo)
+        Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
+    End Function
+
+    <Fact>
+    Public Async Function MembershipInvitationLoadsItsAuditionApplicant() As Task
+        Await PickDatabaseAsync()
+        ' The applicant's lookup row joins its audition, service type and pupil in the local store.
+        Dim ServiceType As New ServiceTypeModel With {.ServiceTypeDsc = "Auditions"}
+        Dim Audition As New AuditionModel With {.AuditionDsc = "Orchestra", .ServiceType = ServiceType.ServiceType}
+        Dim Pupil As New ContactModel With {.ContactName = "Sam Lee", .Individual = True}
+        Dim Applicant As New AuditionApplicantModel With {.Audition = Audition.Audition, .PupilID = Pupil.ContactID, .Status = "I", .VATCode = Guid.NewGuid}
+        Using Proxy As New ServiceTypeProxy
+            Assert.True(Proxy.ValidateLocalTable().Success)
+            Assert.True((Await Proxy.UpdateServiceTypeToSyncAsync(True, ServiceType)).Success)
+        End Using
+        Using Proxy As New AuditionProxy
+            Assert.True(Proxy.ValidateLocalTable().Success)
+            Assert.True((Await Proxy.UpdateAuditionToSyncAsync(True, Audition)).Success)
+        End Using
+        Using Proxy As New ContactProxy
+            Assert.True(Proxy.ValidateLocalTable().Success)
+            Assert.True((Await Proxy.UpdateContactToSyncAsync(True, Pupil)).Success)
+        End Using
+        Using Proxy As New DLInvoiceProxy
+            Assert.True(Proxy.ValidateLocalTable().Success)
+        End Using
+        Using Proxy As New AuditionApplicantProxy
+            Assert.True(Proxy.ValidateLocalTable().Success)
+            Dim Cached = Await Proxy.UpdateAuditionApplicantToSyncAsync(True, Applicant)
+            Assert.True(Cached.Success, Cached.ErrorContext?.Message)
+        End Using
+        Dim Member As New GroupMemberViewModel(Nothing, False, New GroupMemberModel With {.InviteAuditionApplicant = Applicant.AuditionApplicant})
+
+        Await Member.EnsureInviteAuditionApplicant_AuditionApplicantLKLoadedAsync()
+
+        Assert.Equal(Applicant.AuditionApplicant, Member.InviteAuditionApplicant_AuditionApplicantLK.ID)
+        Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
+    End Function
+
+End Class
