@@ -9,7 +9,7 @@
 ' {Model}DependantsMask brings its dependant lists (a user's rights). Replies are 014's envelopes,
 ' written with Newtonsoft as BaseProxy reads them, a model with all its values (DataServer.Wire.vb).
 ' V5's proxies (045) and the directory's (057 ZendevioADProxy) are served from the same files in
-' their own form (DataServer.V5.vb).
+' their own form (DataServer.V5.vb); 057's rooms and messages from 058's models (DataServer.Zendevio.vb).
 Imports System.Globalization
 Imports System.IO
 Imports System.Net
@@ -122,7 +122,7 @@ Partial Public Class DataServer
 
         Dim Key = Request.Headers("APIKey")
         SyncLock Gate
-            ModelSource = If(IsV5Request(Request, Action, Key), V5Models, XperiosModels)
+            ModelSource = If(IsV5Request(Request, Action, Key), V5Models, If(IsZendevioRequest(Controller, Action), ZendevioModels, XperiosModels))
             ' A connection check made before a database is picked names none.
             If String.IsNullOrEmpty(Key) AndAlso String.Equals(UrlPath.Trim("/"c), "ConnectionManager/CheckConnection", StringComparison.OrdinalIgnoreCase) Then Return New ServerReplyContext
             Dim DatabaseFile = ResolveDatabase(Key)
@@ -268,7 +268,8 @@ Partial Public Class DataServer
 
     ''' <summary>
     ''' Rows whose columns equal the query's values (IncludeArchive, Offset and Take excepted, and
-    ''' IncludeArchive=False leaving archived rows out); Condition adds a where clause of its own.
+    ''' IncludeArchive=False leaving archived rows out; a model with no Archive is never archived);
+    ''' Condition adds a where clause of its own.
     ''' </summary>
     Private Function ReadModels(Db As SqliteConnection, Table As ModelTable, Query As Specialized.NameValueCollection, Condition As String, Optional Order As String = "rowid") As List(Of IBaseModel)
         Dim Sql As New StringBuilder($"Select * from [{Table.TableName}] where RecordDeleted = 0 {Condition}")
@@ -279,7 +280,7 @@ Partial Public Class DataServer
                 If Condition.Contains("@Since") AndAlso {"lastsyncdatetime", "customerid", "owner", "syncsplitmode"}.Contains(Name.ToLowerInvariant) Then Continue For
                 Select Case Name.ToLowerInvariant
                     Case "includearchive"
-                        If Not Boolean.Parse(Query(Name)) AndAlso Table.Columns.ContainsKey("Archive") Then Sql.Append(" and Archive = 0")
+                        If Not Boolean.Parse(Query(Name)) AndAlso Table.Columns.ContainsKey("Archive") Then Sql.Append(" and coalesce(Archive, 0) = 0")
                     Case "offset", "take", "includecontact"
                     Case Else
                         If Name.EndsWith("DependantsMask", StringComparison.OrdinalIgnoreCase) Then Continue For
@@ -328,7 +329,7 @@ Partial Public Class DataServer
     ''' contact's ContactID, as vw_Customer and the user lookup join them); else Nothing.
     ''' </summary>
     Private Function GetContactTable(Db As SqliteConnection, Table As ModelTable) As ModelTable
-        If Not ModelSource.ContactBaseModel.IsAssignableFrom(Table.ModelType) Then Return Nothing
+        If ModelSource.ContactBaseModel Is Nothing OrElse Not ModelSource.ContactBaseModel.IsAssignableFrom(Table.ModelType) Then Return Nothing
         Dim Contact = GetModelTable("Contact")
         EnsureTable(Db, Contact)
         Return Contact
@@ -549,7 +550,7 @@ Partial Public Class DataServer
     ''' </summary>
     Private Shared Function IsColumnType(Type As Type) As Boolean
         Dim T = If(Nullable.GetUnderlyingType(Type), Type)
-        Return T.IsPrimitive OrElse T.IsEnum OrElse {GetType(String), GetType(Guid), GetType(Date), GetType(Decimal), GetType(Byte())}.Contains(T)
+        Return T.IsPrimitive OrElse T.IsEnum OrElse {GetType(String), GetType(Guid), GetType(Date), GetType(DateTimeOffset), GetType(Decimal), GetType(Byte())}.Contains(T)
     End Function
 
     Private Shared Function ColumnType(Table As ModelTable, Column As String) As Type
@@ -571,6 +572,7 @@ Partial Public Class DataServer
         If Value Is Nothing Then Return DBNull.Value
         If TypeOf Value Is Guid Then Return Value.ToString()
         If TypeOf Value Is Date Then Return CDate(Value).ToString(DateFormat, CultureInfo.InvariantCulture)
+        If TypeOf Value Is DateTimeOffset Then Return CType(Value, DateTimeOffset).ToString("o", CultureInfo.InvariantCulture)
         If TypeOf Value Is Boolean Then Return If(CBool(Value), 1, 0)
         If Value.GetType().IsEnum Then Return Convert.ToInt64(Value)
         Return Value
@@ -580,6 +582,7 @@ Partial Public Class DataServer
         Dim T = If(Nullable.GetUnderlyingType(Type), Type)
         If T Is GetType(Guid) Then Return Guid.Parse(Text)
         If T Is GetType(Date) Then Return Date.Parse(Text, CultureInfo.InvariantCulture)
+        If T Is GetType(DateTimeOffset) Then Return DateTimeOffset.Parse(Text, CultureInfo.InvariantCulture)
         If T Is GetType(Boolean) Then Return Text = "1" OrElse Text.Equals("True", StringComparison.OrdinalIgnoreCase)
         If T.IsEnum Then Return [Enum].Parse(T, Text, True)
         Return Convert.ChangeType(Text, T, CultureInfo.InvariantCulture)
