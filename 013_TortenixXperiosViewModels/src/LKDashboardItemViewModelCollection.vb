@@ -24,8 +24,8 @@ Public Class LKDashboardItemViewModelCollection
         Dim vmReturn As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
         If vmReturn IsNot Nothing Then Return vmReturn
         If XperiosViewModel.IncludeArchive Then Return VMLK.Take(XperiosViewModel.LookupTakeNo)
-        ' Without archive, only current entries are shown, at most LookupTakeNo of them.
-        Return VMLK.Where(Function(m) m.IsCurrent).Take(XperiosViewModel.LookupTakeNo)
+        ' Without archive, archived entries are left out; at most LookupTakeNo are shown.
+        Return VMLK.Where(Function(m) m.Archive = False).Take(XperiosViewModel.LookupTakeNo)
       Catch ex As Exception
         Return Nothing
       End Try
