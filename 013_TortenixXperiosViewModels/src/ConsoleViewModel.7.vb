@@ -51,7 +51,9 @@ Partial Public Class ConsoleViewModel
         If Await TerminateExistingOptionAsync() = False Then Return False
 
         Select Case CStr(Param)
-            Case "Dashboard" : DashboardMode = DashboardModeEnum.Dashboards
+            Case "Dashboard"
+                Await LoadDashboardAsync()
+                DashboardMode = DashboardModeEnum.Dashboards
             Case "GetStarted"
                 Await LoadLibraryAsync()
                 DashboardMode = DashboardModeEnum.GetStarted
