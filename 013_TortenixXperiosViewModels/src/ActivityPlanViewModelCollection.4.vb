@@ -226,8 +226,10 @@ Partial Public Class ActivityPlanViewModelCollection
 
     ''' <summary>
     ''' Commit of a plan made by CreateNewActivityAsync: it joins the list, and the list's plans are
-    ''' saved with their years (UpdateActivityPlansAsync); it is then the current plan. A failed save
-    ''' takes it off the list again, and the plan stays in NewActivityPlanViewModel to be mended.
+    ''' saved with their years (UpdateActivityPlansAsync); its year's sessions are then made in the
+    ''' schedule's diary (DiariseNewActivityAsync), to be stored with the card's save, and it is the
+    ''' current plan. A failed save takes it off the list again, and the plan stays in
+    ''' NewActivityPlanViewModel to be mended.
     ''' </summary>
     Private Async Function CommitNewActivityAsync() As Task(Of ServerReplyContext)
         Dim NewPlan = NewActivityPlanViewModel
@@ -237,6 +239,11 @@ Partial Public Class ActivityPlanViewModelCollection
             VmList.Remove(NewPlan)
             DisplayErrorMessage("Create Activity Plan", Reply.ErrorContext)
             Return Reply
+        End If
+        Dim NewYear = NewPlan.ActivityPlanYearViewModelCollection.CurrentListViewModel
+        If NewYear IsNot Nothing Then
+            Reply = Await NewYear.DiariseNewActivityAsync(LKAcademicYearViewModel)
+            If Not Reply.Success Then DisplayErrorMessage("Create Activity Plan", Reply.ErrorContext)
         End If
         NewActivityPlanViewModel = Nothing
         NewPlan.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode

@@ -80,6 +80,109 @@ Partial Public Class ActivityPlanYearViewModel
     End Function
 
     ''' <summary>
+    ''' Creates the first diaries for a new activity. When an academic year is given, the first
+    ''' term's start is used as the start date passed to the rebuild.
+    ''' </summary>
+    Public Async Function DiariseNewActivityAsync(LKAcademicYearViewModel As LKAcademicYearViewModel) As Threading.Tasks.Task(Of ServerReplyContext)
+
+        'in this instance we need to attach schedules to the activity, because they don't exist
+        Dim ScheduleViewModel As ScheduleViewModel = Nothing
+
+        'see if we need to adopt a venue schedule
+        'for the activity plan (venue based schedule)
+        If Not ActivityPlanViewModel.VenueActivityPlanScheduleGuid Is Nothing _
+            AndAlso Not Schedule Is Nothing Then
+
+            'create an instance of the schedule
+            'associated with this model 
+            ScheduleViewModel = New ScheduleViewModel
+            ' The new schedule starts unpublished and tied to this plan and year. It is marked
+            ' as not venue controlled because it belongs to the activity.
+            ScheduleViewModel.IsPublished = False
+            ScheduleViewModel.ActivityPlanGuid = ActivityPlan
+            ScheduleViewModel.ActivityPlanYearGuid = ActivityPlanYear
+            ScheduleViewModel.VenueControlsSchedule = False
+
+            ' The schedule model is taken from the year's schedule through Clone rather than
+            ' by assigning the same reference.
+            ScheduleViewModel.ScheduleModel = Schedule.Clone(Nothing)
+
+
+        End If
+
+        'get first terms start time
+        Dim StartDate As Date = Me.StartDate
+
+        ' Without an academic year the start date stays at the activity plan year's start.
+        If Not LKAcademicYearViewModel Is Nothing Then
+
+            StartDate = LKAcademicYearViewModel.LKAcademicYearTermViewModelList.FirstOrDefault?.LKAcademicYearTermModel.FromDate
+
+
+        End If
+
+
+        'see if we need to load a list of non working blocks in this instance
+        Dim ReplyContext As ServerObjectListReplyContext(Of NonWorkingTimeModel) = _
+            Await ActivityPlanViewModelCollection.NonWorkingTimeViewModelCollection.GetNonWorkingTimeItemsByYearAsync(Me, False)
+
+
+        ' On failure nothing below runs, so teacher non-working time is not loaded and pay
+        ' claims are not defaulted.
+        If ReplyContext.Success = False Then
+
+            Return ReplyContext
+
+        End If
+
+
+        'we also need to load in the teacher NWT
+        'may need to be refactored to try and fit into the activity level scope
+        GetTeacherNonWorkingTimeModelListByYear()
+
+
+        'to set the payclaim rates / teacher columns etc
+        'Loop thru all the diary teachers and run them through the diary claim factory
+        'we only want to do this once the teacher has a diary populated otherwise we generate
+        'additional levels of diary and recursive errors
+        For Each DiaryTeacherViewModel As DiaryTeacherViewModel In DiaryTeacherViewModelList
+
+
+
+            ' The True argument is applied to every diary teacher before the schedule cache is
+            ' reset and the diaries are recreated.
+            DiaryTeacherViewModel.DefaultPayClaimArrayFromDetails(True)
+
+        Next
+
+
+        'Flush the history cache as this isnt needed for new activities,
+        'doing this also ensures the start times etc are marked as good
+        'then we know its safe to ignore the start cache
+        ResetScheduleCache()
+
+        'make sure we populate the venue level context
+        Dim VenueNonWorkingTimeList As List(Of NonWorkingTimeModel) = _
+            (From NonWorkingTime As NonWorkingTimeModel In ReplyContext.ObjectList _
+            Where NonWorkingTime.EntityGuid = VenueNonWorkingTimeGuid).ToList
+
+
+        'an ActivityPlanYear will ALWAYS have a venue
+        'therefore lets render the new session
+        Dim ActivityPlanYearTuple As Tuple(Of ActivityPlanYearViewModel, ScheduleViewModel) = _
+            New Tuple(Of ActivityPlanYearViewModel, ScheduleViewModel)(Me, ScheduleViewModel)
+
+        'create a brand new diary based on this schedule
+        'from the new start date specified on the form 
+        'with a duration based on the activity plan year as we don't yet know the end date
+        'we get this though by updating the start date
+        'so for the time being pass in the activity plan end date as that too will be the recurrence end date, as we have no end date specified.
+        Return Await RecreateDiaryEntries(False, Me.StartDate, True, New NonWorkingTimeModel() {}, Nothing, StartDate, VenueNonWorkingTimeList, Nothing)
+
+
+    End Function
+
+    ''' <summary>
     ''' Rebuilds diaries from the amended entry's projected start up to the year's end date.
     ''' Activity, venue and venue sub non-working time are gathered first, then persisted
     ''' diaries are purged before any new ones are made.

@@ -1,9 +1,9 @@
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
-' The schedule members that DiariseEntryChangedAsync (ActivityPlanYearViewModel.14) calls: a change
-' made on one entry of this plan year is diarised onto the entries that follow it, over the
-' schedule's diary (ActivityPlanViewModelCollection.DiaryViewModelCollection).
+' The schedule members that DiariseEntryChangedAsync and DiariseNewActivityAsync (ActivityPlanYearViewModel.14)
+' call: a change made on one entry of this plan year is diarised onto the entries that follow it, and a new
+' activity's sessions are made, over the schedule's diary (ActivityPlanViewModelCollection.DiaryViewModelCollection).
 Partial Public Class ActivityPlanYearViewModel
 
     Private ReadOnly m_ProjectedDiaryCache As New Dictionary(Of Guid, Date)
@@ -180,6 +180,93 @@ Partial Public Class ActivityPlanYearViewModel
         RefreshDiaryTermSummaryViewModelList()
         Return New ServerReplyContext
     End Function
+
+#Region "DiariseNewActivityAsync"
+
+    ''' <summary>
+    ''' The contact whose non-working time is the venue's (NonWorkingTimeModel.EntityGuid): the plan's venue.
+    ''' </summary>
+    Public ReadOnly Property VenueNonWorkingTimeGuid As Guid?
+        Get
+            Return ActivityPlanViewModel.VenueID
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The teacher rows of the schedule's edit panel: the teachers the plan's sessions are given.
+    ''' </summary>
+    Public ReadOnly Property DiaryTeacherViewModelList As List(Of DiaryTeacherViewModel)
+        Get
+            Return If(ActivityPlanViewModelCollection.EditDiaryInfoViewModel?.DiaryTeacherList, New List(Of DiaryTeacherViewModel))
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Reads the non-working time of the teachers on this plan year's entries and of its teacher
+    ''' rows again from the schedule owner's list.
+    ''' </summary>
+    Public Sub GetTeacherNonWorkingTimeModelListByYear()
+        TeacherNonWorkingTimeModelList = Nothing
+        LoadTeacherNonWorkingTimeModelList(ActivityPlanYear)
+        Dim Rows = DiaryTeacherViewModelList.Where(Function(x) x.Teacher_WorkerID IsNot Nothing).Select(Function(x) x.Teacher_WorkerID).ToList
+        TeacherNonWorkingTimeModelList.AddRange(NonWorkingTimeViewModelCollection.ToModelList(ActivityPlanViewModelCollection.NonWorkingTimeViewModelCollection.VmList.Where(
+            Function(x) x.Archive = False AndAlso Rows.Contains(x.ContactID) AndAlso Not TeacherNonWorkingTimeModelList.Any(Function(y) y.NonWorkingTime = x.NonWorkingTime))))
+    End Sub
+
+    ''' <summary>
+    ''' Makes the plan year's sessions (a new activity's, DiariseNewActivityAsync): DiaryManager.Diarise
+    ''' lays them out from the year's terms and their sessions, the plan's day, time and duration
+    ''' (the schedule's EditDiaryInfoViewModel), its venue and its teacher rows (their pay claims, or
+    ''' TeacherList where given), from FromDateTime on (a plan not linked to terms from
+    ''' FirstSessionDate), passing over the public holidays of the year (DiaryManager.BankHolidayDates
+    ''' and those stored) unless the plan ignores them and, with KeepOutOfNonWorkingTime, the given
+    ''' blocks and the teachers'; CommitDiaryChanges then adds them to the schedule's diary, which
+    ''' stores them with the card's save.
+    ''' </summary>
+    Public Async Function RecreateDiaryEntries(EditRecurrenceMode As Boolean, FromDateTime As Date, KeepOutOfNonWorkingTime As Boolean,
+                                               ActivityNonWorkingTimeDateList As NonWorkingTimeModel(), VenueNonWorkingTimeDateList As NonWorkingTimeModel(),
+                                               FirstSessionDate As Date, VenueNonWorkingTimeList As List(Of NonWorkingTimeModel), TeacherList As Dictionary(Of Guid, TeacherInfo)) As Threading.Tasks.Task(Of ServerReplyContext)
+        Dim Edit = ActivityPlanViewModelCollection.EditDiaryInfoViewModel
+        ' The entries are named after the plan's venue and take its category.
+        If ActivityPlanViewModel.VenueID IsNot Nothing AndAlso ActivityPlanViewModel.VenueID_ContactLK Is Nothing Then Await ActivityPlanViewModel.EnsureVenueID_ContactLKLoadedAsync()
+        Dim Keep = Function(Blocks As IEnumerable(Of NonWorkingTimeModel)) If(KeepOutOfNonWorkingTime AndAlso Blocks IsNot Nothing, Blocks.ToList, New List(Of NonWorkingTimeModel))
+        If TeacherList Is Nothing Then
+            TeacherList = DiaryTeacherViewModelList.Where(Function(x) x.Teacher_WorkerID IsNot Nothing AndAlso x.PayClaim IsNot Nothing).ToDictionary(Function(x) x.Teacher_WorkerID.Value, Function(x) x.PayClaim)
+        End If
+        For Each Teacher In TeacherList
+            Teacher.Value.NonWorkingTimeModelList = Keep(TeacherNonWorkingTimeModelList?.Where(Function(x) Nullable.Equals(x.ContactID, CType(Teacher.Key, Guid?))))
+        Next
+        Dim Terms = {LKAcademicYearTerm1ViewModel, LKAcademicYearTerm2ViewModel, LKAcademicYearTerm3ViewModel, LKAcademicYearTerm4ViewModel, LKAcademicYearTerm5ViewModel, LKAcademicYearTerm6ViewModel}.Where(Function(x) x IsNot Nothing)
+        Dim Holidays = XperiosViewModel.BankHolidayModelList.ToList
+        If AcademicYear_AcademicYearNo > 0 Then
+            Holidays.AddRange(DiaryManager.BankHolidayDates(CType(XperiosViewModel.CurrentConfiguration.EducationSystem, ConfigurationModel.EducationSystemEnum), AcademicYear_AcademicYearNo).Select(Function(x) New BankHolidayModel With {.BankHoliday = Guid.NewGuid, .HolidayDate = x}))
+        End If
+        Dim Info As New DiariseInfo With {
+            .DiaryModels = New List(Of DiaryModel), .DayNo = Edit.DayNo, .ScheduledLocalTime = If(Edit.ScheduledTime, Date.MinValue), .Duration = Edit.Duration,
+            .VenueID = ActivityPlanViewModel.VenueID, .VenueName = ActivityPlanViewModel.VenueID_ContactName, .VenueContactCategory = ActivityPlanViewModel.VenueID_ContactCategory,
+            .ActivityPlanDsc = ActivityPlanViewModel.ActivityPlanDsc, .ServiceTypeCategory = CType(ActivityPlanViewModel.ServiceType_ServiceTypeCategory, ServiceTypeModel.ServiceTypeCategoryEnum),
+            .LinkedToTerms = ActivityPlanViewModel.LinkedToTerms, .IgnoreBankHolidays = ActivityPlanViewModel.IgnoreBankHolidays,
+            .StartDate = FromDateTime, .EndDate = ActivityPlanViewModel.EndDate, .ActivityPlanYear = ActivityPlanYear, .AcademicYear = AcademicYear,
+            .Frequency = Frequency, .FromSessionNo = 1, .EditRecurrenceMode = EditRecurrenceMode,
+            .Term1Sessions = Term1Sessions, .Term2Sessions = Term2Sessions, .Term3Sessions = Term3Sessions, .Term4Sessions = Term4Sessions, .Term5Sessions = Term5Sessions, .Term6Sessions = Term6Sessions,
+            .Term1Start = Term1StartDate, .Term2Start = Term2StartDate, .Term3Start = Term3StartDate, .Term4Start = Term4StartDate, .Term5Start = Term5StartDate, .Term6Start = Term6StartDate,
+            .AcademicYearDefaultFirstSession = FirstSessionDate, .AcademicYearNo = AcademicYear_AcademicYearNo, .StartAcademicYearMonth = XperiosViewModel.CurrentConfiguration.StartAcademicYearMonth,
+            .ScheduleTermInfoList = Terms.Select(Function(x) New ScheduleTermInfo With {.AcademicYearTerm = x.ID, .TermNo = x.TermNo, .DefaultFirstSession = x.DefaultFirstSession,
+                                                   .FromDate = x.FromDate, .ToDate = x.ToDate, .BreakFromDate = x.BreakFromDate, .BreakToDate = x.BreakToDate}).ToList,
+            .OrganisationNonWorkingTimeModelList = Keep(ActivityNonWorkingTimeDateList), .ServiceTypeNonWorkingTimeModelList = New List(Of NonWorkingTimeModel),
+            .VenueNonWorkingTimeModelList = Keep(If(VenueNonWorkingTimeList, New List(Of NonWorkingTimeModel)).Concat(If(VenueNonWorkingTimeDateList, {}))),
+            .BankHolidayModelList = Holidays, .TeacherList = TeacherList, .PupilList = New List(Of PupilInfo)}
+
+        Dim ReplyContext As ServerReplyContext
+        Using Manager As New DiaryManager
+            ReplyContext = Manager.Diarise(Info, Nothing)
+        End Using
+        If ReplyContext.Success Then ReplyContext = CommitDiaryChanges(Info.DiaryModels)
+        If ReplyContext.Success Then RefreshDiaryTermSummaryViewModelList()
+        Return ReplyContext
+    End Function
+
+#End Region
 
 #Region "RecalculateCostAsync"
 

@@ -598,4 +598,17 @@ Public Class LKAcademicYearViewModel
 
 #End Region
 
+	''' <summary>
+	''' The year's terms in term order, read through the academic year term lookup (a new
+	''' activity's diarise starts from the first, ActivityPlanYearViewModel.DiariseNewActivityAsync);
+	''' none where the lookup fails.
+	''' </summary>
+	Public ReadOnly Property LKAcademicYearTermViewModelList As List(Of LKAcademicYearTermViewModel)
+		Get
+			Dim Reply = Task.Run(Function() New AcademicYearTermProxy().AcademicYearTermLookupAsync()).GetAwaiter().GetResult()
+			If Not Reply.Success Then Return New List(Of LKAcademicYearTermViewModel)
+			Return Reply.ModelList.Where(Function(x) x.AcademicYear = ID).OrderBy(Function(x) x.TermNo).Select(Function(x) New LKAcademicYearTermViewModel With {.LKAcademicYearTermModel = x}).ToList
+		End Get
+	End Property
+
 End Class

@@ -1,6 +1,8 @@
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
-' The non-working time a diarised change keeps its sessions out of (ActivityPlanYearViewModel.DiariseEntryChangedAsync).
+' The non-working time a diarised change or a new activity keeps its sessions out of (ActivityPlanYearViewModel.DiariseEntryChangedAsync, DiariseNewActivityAsync).
 Partial Public Class NonWorkingTimeViewModelCollection
 
     ''' <summary>
@@ -32,6 +34,23 @@ Partial Public Class NonWorkingTimeViewModelCollection
         If Block.Archive OrElse VenueID Is Nothing OrElse Not Nullable.Equals(Block.ContactID, VenueID) Then Return False
         Dim Days = Math.Min(7, CInt((Block.ToDate.Date - Block.FromDate.Date).TotalDays) + 1)
         Return Enumerable.Range(0, Math.Max(1, Days)).Any(Function(i) Block.FromDate.Date.AddDays(i).DayOfWeek = Day)
+    End Function
+
+    ''' <summary>
+    ''' The blocks of the plan year's academic year as the server holds them (approved ones only
+    ''' where OnlyApproved), archived ones left out.
+    ''' </summary>
+    Public Async Function GetNonWorkingTimeItemsByYearAsync(ActivityPlanYearViewModel As ActivityPlanYearViewModel, OnlyApproved As Boolean) As Task(Of ServerObjectListReplyContext(Of NonWorkingTimeModel))
+        Dim ReplyContext As New ServerObjectListReplyContext(Of NonWorkingTimeModel)
+        Using Proxy As New NonWorkingTimeProxy
+            Dim Found = Await Proxy.GetNonWorkingTimeModelListByAcademicYearAsync(ActivityPlanYearViewModel.AcademicYear)
+            If Not Found.Success Then
+                ReplyContext.SetError(Found.ErrorContext, "")
+                Return ReplyContext
+            End If
+            ReplyContext.ObjectList.AddRange(Found.ModelList.Where(Function(x) x.Archive = False AndAlso (x.Approved OrElse Not OnlyApproved)))
+        End Using
+        Return ReplyContext
     End Function
 
     Friend Shared Function ToModelList(Blocks As IEnumerable(Of NonWorkingTimeViewModel)) As List(Of NonWorkingTimeModel)

@@ -15,6 +15,26 @@ Public Class ScheduleViewModel
     Public Property PreferAlternateTimeTable As Boolean
 
     ''' <summary>
+    ''' What a new activity's own schedule records (ActivityPlanYearViewModel.DiariseNewActivityAsync):
+    ''' its plan and plan year, whether it is published and whether its venue's timetable sets it,
+    ''' and the plan year's schedule it was copied from.
+    ''' </summary>
+    Public Property IsPublished As Boolean
+    Public Property ActivityPlanGuid As Guid
+    Public Property ActivityPlanYearGuid As Guid
+    Public Property VenueControlsSchedule As Boolean
+    Public Property ScheduleModel As ScheduleViewModel
+
+    ''' <summary>
+    ''' A copy of this schedule; DisplayProperties, when given, are the copy's own.
+    ''' </summary>
+    Public Function Clone(DisplayProperties As ScheduleDisplayProperties) As ScheduleViewModel
+        Dim Copy = CType(MemberwiseClone(), ScheduleViewModel)
+        If DisplayProperties IsNot Nothing Then Copy.ScheduleDisplayPropertiesWrapper = DisplayProperties
+        Return Copy
+    End Function
+
+    ''' <summary>
     ''' Loads only while the shared list is empty, so a later call returns a new reply without
     ''' reloading anything. On a failed lookup nothing has been added yet, so the next call
     ''' tries again.

@@ -106,4 +106,14 @@ Public Class NonWorkingTimeModel
 
         Return Statements
     End Function
+    ''' <summary>
+    ''' The contact whose time the block is (a venue's, a teacher's), as a new activity picks its
+    ''' venue's blocks by it (ActivityPlanYearViewModel.DiariseNewActivityAsync); not stored.
+    ''' </summary>
+    Public ReadOnly Property EntityGuid As Guid?
+        Get
+            Return ContactID
+        End Get
+    End Property
+
 End Class
