@@ -223,4 +223,45 @@ Partial Public Class PupilActivityViewModelCollection
 
     End Function
 
+    Public Async Function HireLookupAwaitingProvidedAsync(ServiceTypeCategory As ServiceTypeModel.ServiceTypeCategoryEnum) As Task(Of ServerReplyContext)
+
+        Dim pobjProxyReply = Await New HireProxy().HireLookupAwaitingProvidedAsync(ServiceTypeCategory)
+
+        ' The list is replaced before the reply is checked, so a failed lookup leaves an empty
+        ' grid rather than the previous items.
+        VmList = New NotifyingList(Of IPupilActivityViewModel)
+
+        If pobjProxyReply.Success Then
+
+            For Each objAppModel In pobjProxyReply.ModelList
+
+
+                Dim pobjAppVM As New HireViewModel(Rootviewmodel:=Me,
+                                               ReferenceRecord:=True,
+                                               ServiceTypeModel:=Nothing,
+                                                PupilModel:=Nothing) With {
+                                                                     .LKViewModel = New LKHireViewModel With
+                                                                                    {
+                                                                                        .LKHireModel = objAppModel
+                                                                                    },
+                                                                        .IsAwaitingProvide = True
+                                                                     }
+
+                ' Assignments are loaded one hire at a time, each awaited before the next item is
+                ' built.
+                Await Me.LoadAssignmentsAsync(pobjAppVM.HireID)
+
+            Next
+
+        End If
+
+        ' This runs on success and failure alike, so callers must check the returned reply to tell
+        ' an empty result from an error.
+        RefreshCollectionList()
+        ShowLoadingProgress = False
+        ShowActivityGrid = True
+
+        Return pobjProxyReply
+    End Function
+
 End Class

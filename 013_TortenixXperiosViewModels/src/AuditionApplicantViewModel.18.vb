@@ -105,6 +105,14 @@ Partial Public Class AuditionApplicantViewModel
 
 #End Region
 
+   Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
+      Await Me.LoadLookupListsAsync()
+
+      ' The flag is set after the lists finish loading, and the result is always True.
+      Me.LookupsLoaded = True
+
+      Return True
+   End Function
 
 #Region "Advanced Methods"
 

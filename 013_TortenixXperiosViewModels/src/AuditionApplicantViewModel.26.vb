@@ -32,6 +32,32 @@ Partial Public Class AuditionApplicantViewModel
 
 
 
+    Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
+        If (IncludeDependantsMask And 1) <> 0 Then
+            Await AuditionApplicantItemViewModelCollection.LoadLookupsAsync()
+            Await AuditionApplicantItemViewModelCollection.InitialiseDataloadAsync()
+            Using itemsReply As ServerModelListReplyContext(Of AuditionApplicantItemModel) = Await AuditionApplicantItemViewModelCollection.GetItemsByAuditionApplicantAsync(AuditionApplicant)
+                If Not itemsReply.Success Then
+                    DisplayErrorMessage("Get child AuditionApplicantItem records", itemsReply.ErrorContext, Nothing)
+                    ' Returning here also skips the time-slot load.
+                    Return itemsReply.ToServerReplyContext()
+                End If
+                ItemModel.AuditionApplicantItemModels = itemsReply.ModelList
+            End Using
+        End If
+        If (IncludeDependantsMask And 2) <> 0 Then
+            Await AuditionApplicantTimeSlotViewModelCollection.LoadLookupsAsync()
+            Await AuditionApplicantTimeSlotViewModelCollection.InitialiseDataloadAsync()
+            Using timeSlotsReply As ServerModelListReplyContext(Of AuditionApplicantTimeSlotModel) = Await AuditionApplicantTimeSlotViewModelCollection.GetItemsByAuditionApplicantAsync(AuditionApplicant)
+                If Not timeSlotsReply.Success Then
+                    DisplayErrorMessage("Get child AuditionApplicantTimeSlot records", timeSlotsReply.ErrorContext, Nothing)
+                    Return timeSlotsReply.ToServerReplyContext()
+                End If
+                ItemModel.AuditionApplicantTimeSlotModels = timeSlotsReply.ModelList
+            End Using
+        End If
+        Return Await Task.FromResult(New ServerReplyContext())
+    End Function
 
     Public Overrides Async Function AfterGetItemAsync() As Task(Of ServerReplyContext)
         ' Relies on LoadLinkedTablesAsync having filled these lists first.

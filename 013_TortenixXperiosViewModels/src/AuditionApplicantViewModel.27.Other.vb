@@ -10,6 +10,83 @@ Imports Tortenix.Xperios.ViewModels.DocumentTemplateViewModel
 Imports Tortenix.Xperios.ViewModels.InvoiceViewModel
 
 Partial Public Class AuditionApplicantViewModel
+#Region " AuditionApplicantBase Partial Methods "
+
+    ''' <summary>
+    ''' Added or modified items push a full copy to the sync store, deleted items push a delete
+    ''' by key, and unchanged items push nothing.
+    ''' </summary>
+    Public Async Function UpdateLKDataAsync(ClientProxy As AuditionApplicantProxy) As Task
+
+        If Me.ItemModel.WasAddedOrModified() = True Then
+
+            ' Built from the view-model properties, not from ItemModel. A field left out here
+            ' never reaches the sync store.
+            Dim Model As New AuditionApplicantModel() With {
+                    .AuditionApplicant = Me.AuditionApplicant,
+                    .Audition = Me.Audition,
+                    .PupilID = Me.PupilID,
+                    .Debtor = Me.Debtor,
+                    .Booker = Me.Booker,
+                    .InvoiceTransID = Me.InvoiceTransID,
+                    .Status = Me.Status,
+                    .Experience = Me.Experience,
+                    .Reason = Me.Reason,
+                    .ApplicationDateTime = Me.ApplicationDateTime,
+                    .ApplicationRef = Me.ApplicationRef,
+                    .Fee = Me.Fee,
+                    .DiscountCodeID = Me.DiscountCodeID,
+                    .DiscountCodeAmt = Me.DiscountCodeAmt,
+                    .Bursary1 = Me.Bursary1,
+                    .Bursary2 = Me.Bursary2,
+                    .Bursary1Amt = Me.Bursary1Amt,
+                    .Bursary2Amt = Me.Bursary2Amt,
+                    .VATCode = Me.VATCode,
+                    .VATRate = Me.VATRate,
+                    .GoodsValue = Me.GoodsValue,
+                    .VATValue = Me.VATValue,
+                    .InterestSource = Me.InterestSource,
+                    .AdditionalInformationForm = Me.AdditionalInformationForm,
+                    .AdditionalInformationXML = Me.AdditionalInformationXML,
+                    .AuditionResultXML = Me.AuditionResultXML,
+                    .LeaveRequestDate = Me.LeaveRequestDate,
+                    .LeaveRequestInfo = Me.LeaveRequestInfo,
+                    .LeaveReason = Me.LeaveReason,
+                    .LeaveReasonInfo = Me.LeaveReasonInfo,
+                    .FinishDate = Me.FinishDate,
+                    .ChangeRequestDate = Me.ChangeRequestDate,
+                    .ChangeRequestInfo = Me.ChangeRequestInfo,
+                    .Tags = Me.Tags,
+                    .AuditionTimeSlot = Me.AuditionTimeSlot,
+                    .Remission = Me.Remission,
+                    .RemissionAmt = Me.RemissionAmt,
+                    .Subsidy = Me.Subsidy,
+                    .SubsidyAmt = Me.SubsidyAmt,
+                    .DiscountDsc = Me.DiscountDsc,
+                    .Discount = Me.Discount,
+                    .MultiDiscountType = Me.MultiDiscountType,
+                    .MultiDiscountValue = Me.MultiDiscountValue,
+                    .MultiDiscount = Me.MultiDiscount,
+                    .SiblingDiscountType = Me.SiblingDiscountType,
+                    .SiblingDiscountValue = Me.SiblingDiscountValue,
+                    .SiblingDiscount = Me.SiblingDiscount,
+                    .Narrative = Me.Narrative
+                }
+
+            Await ClientProxy.UpdateAuditionApplicantToSyncAsync(True, Model)
+
+        ElseIf Me.ItemModel.WasDeleted() = True Then
+
+            ' The delete is identified only by the AuditionApplicant key.
+            Await ClientProxy.DeleteAuditionApplicantToSyncAsync(True, Me.AuditionApplicant)
+
+        End If ' If Me.ItemModel.WasAddedOrModified = True Then
+
+    End Function
+
+#End Region 'AuditionApplicantBase Partial Methods
+
+
 #Region " LK - AuditionTimeSlot_AuditionTimeSlotLK : LowerKeyAuditionTimeSlot "
 
     Protected Overridable Async Function EnsureAuditionTimeSlot_AuditionTimeSlotLKLoadedAsync() As Task

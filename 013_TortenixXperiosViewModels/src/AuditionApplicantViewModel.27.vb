@@ -84,6 +84,24 @@ Partial Public Class AuditionApplicantViewModel
 
 #Region " LK - Booker_ContactLK : LowerKeyContact "
 
+    Protected Overridable Async Function EnsureBooker_ContactLKLoadedAsync() As Task
+        ' Same cache rule as the time slot: reload only when empty or when Booker has changed.
+        If Me.m_Booker_ContactLK Is Nothing OrElse Me.m_Booker_ContactLK.ID <> Me.Booker Then
+            Dim ClientProxy As New Tortenix.Xperios.DataProxy.ContactProxy(Me.UseMaster, False)
+            Dim ReplyModel As ServerLKModelReplyContext(Of LKContactModel) = Await ClientProxy.ContactLookupItemAsync(CType(Me.Booker, Guid))
+            If Not ReplyModel.Success Then
+                ' A failed lookup keeps the previous contact and shows an error. The fetch is
+                ' tried again on the next call.
+                DisplayErrorMessage("Lookup Contact", ReplyModel.ErrorContext, Nothing)
+            Else
+                Me.m_Booker_ContactLK = New LKContactViewModel() With {.LKContactModel = ReplyModel.Model}
+                Me.RaisePropertyChanged("Booker_ContactLK")
+                Me.RaisePropertyChanged("Booker_DisplayName")
+                Me.LookupPopulated("Booker_ContactLK")
+            End If
+        End If
+
+    End Function
 
 #End Region ' LKSource - Contact: LowerKeyContact
 

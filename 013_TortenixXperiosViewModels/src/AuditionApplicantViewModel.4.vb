@@ -90,28 +90,6 @@ Partial Public Class AuditionApplicantViewModel
         Return Nothing
     End Function
 
-    Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
-        Dim Result As ServerReplyContext
-        Result = Await LoadLinkedTablesAsync()
-        Return Result
-    End Function
-    Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-    End Function
-    Public Function AddAuditionApplicantItem() As AuditionApplicantItemViewModel
-        Dim ListItemModel As AuditionApplicantItemModel
-        ' The item is added through the applicant's model first, and the view model below only
-        ' wraps that model.
-        ListItemModel = ItemModel.AddAuditionApplicantItem
-        Dim VM As AuditionApplicantItemViewModel
-        ' Attach = True makes the constructor add the new view model to the collection's list
-        ' before the refresh below runs.
-        VM = New AuditionApplicantItemViewModel(AuditionApplicantItemViewModelCollection, True, ListItemModel, Nothing, False)
-        Modified = True
-        ' Refreshing with LastRecord makes the last entry current, so the item just added becomes
-        ' the selected one.
-        AuditionApplicantItemViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.LastRecord)
-        Return VM
-    End Function
     Public Function AddAuditionApplicantTimeSlot() As AuditionApplicantTimeSlotViewModel
         Dim ListItemModel As AuditionApplicantTimeSlotModel
         ListItemModel = ItemModel.AddAuditionApplicantTimeSlot
@@ -187,9 +165,6 @@ Partial Public Class AuditionApplicantViewModel
         NewLKViewModel.LKAuditionApplicantModel = NewLKModel
         Me.LKViewModel = NewLKViewModel
     End Sub
-    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-        MyBase.LoadLookupsAsync()
-    End Function
 
 #Region "DataModel Properties - Begin"
     <VSEditor("tblAudition", "AuditionDsc", MaxLength:=100)>

@@ -363,21 +363,6 @@ Partial Public Class AuditionApplicantViewModel
     End Property
     Private m_Booker_ContactLK As LKContactViewModel
 
-    ''' <summary>
-    ''' Reads the booker's contact by key when the held one is missing or belongs to another booker
-    ''' (the form ExamSessionApplicantViewModel uses), and raises the change so bindings read it again.
-    ''' </summary>
-    Public Async Function EnsureBooker_ContactLKLoadedAsync() As Task
-        If Not Booker.HasValue Then Exit Function
-        If m_Booker_ContactLK Is Nothing OrElse m_Booker_ContactLK.ID <> Booker.Value Then
-            Dim Reply = Await New ContactProxy(UseMaster).ContactLookupItemAsync(Booker.Value)
-            If Reply.Success Then
-                m_Booker_ContactLK = New LKContactViewModel With {.LKContactModel = Reply.Model}
-                RaisePropertyChanged("Booker_ContactLK")
-            End If
-        End If
-    End Function
-
     Public ReadOnly Property Booker_DisplayName As String
         Get
             ' Design mode returns a placeholder without touching the lookup or starting a load.

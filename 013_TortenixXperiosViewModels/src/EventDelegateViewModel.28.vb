@@ -26,4 +26,42 @@ Partial Public Class EventDelegateViewModel
 
 
 
+    Public Overridable Async Function EnsureBooker_ContactLKLoadedAsync() As Task
+
+        Dim bContactCodeChanged As Boolean
+        Dim oSLMRC As ServerLKModelReplyContext(Of LKContactModel)
+
+        ' The cached lookup is reused only while its ID still matches Booker.
+        If Not (Me.m_Booker_ContactLK Is Nothing) Then
+            bContactCodeChanged = (Not (Me.m_Booker_ContactLK.ID = Me.Booker))
+            If (bContactCodeChanged) Then
+                ' The cache is cleared before the fetch, so a failed lookup leaves it Nothing and
+                ' the next call retries.
+                Me.m_Booker_ContactLK = Nothing
+
+            Else
+                Return
+
+            End If
+
+        End If
+
+        Dim oContactProxy As New ContactProxy(Me.UseMaster, False)
+        oSLMRC = Await oContactProxy.ContactLookupItemAsync(Booker.Value)
+        If Not (oSLMRC.Success) Then
+            ' On failure no property change is raised and the cache stays empty.
+            DisplayErrorMessage("Lookup Contact",
+                                oSLMRC.ErrorContext,
+                                Nothing)
+        Else
+            Me.m_Booker_ContactLK = New LKContactViewModel With {
+                .LKContactModel = oSLMRC.Model
+            }
+            RaisePropertyChanged("Booker_ContactLK")
+            RaisePropertyChanged("Booker_DisplayName")
+            LookupPopulated("Booker_ContactLK")
+        End If
+
+    End Function
+
 End Class

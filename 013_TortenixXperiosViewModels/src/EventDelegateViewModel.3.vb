@@ -908,18 +908,6 @@ Partial Public Class EventDelegateViewModel
 #End Region
 #Region "Field View Models"
 #Region "Booker_Contact"
-    ''' <summary>
-    ''' Loads Booker_ContactLK depending on current Booker_ContactLK property values.
-    ''' </summary>
-    Public Async Function EnsureBooker_ContactLKLoadedAsync() As Task
-        ' Reads the booker's contact by key, as the other lookups do; the field is read, not the
-        ' getter, which would start this load again.
-        If Not Booker.HasValue Then Exit Function
-        If m_Booker_ContactLK Is Nothing OrElse m_Booker_ContactLK.ID <> Booker.Value Then
-            Dim Reply = Await New ContactProxy(UseMaster).ContactLookupItemAsync(Booker.Value)
-            If Reply.Success Then Booker_ContactLK = New LKContactViewModel With {.LKContactModel = Reply.Model}
-        End If
-    End Function
 
 
 #End Region

@@ -26,8 +26,11 @@ Partial Public Class ExamSessionApplicantViewModel
         End Get
     End Property
 
-
-
+    Public Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
+        ' The ID is passed as a function, so it is read when the loader calls it, not when this
+        ' method is entered.
+        Await LoadAttachedItem(m_PupilID_PupilLK, Function() PupilID)
+    End Function
 
     ''' <summary>
     ''' Lookup record for the pupil named by PupilID. Every PupilID_* property below reads through

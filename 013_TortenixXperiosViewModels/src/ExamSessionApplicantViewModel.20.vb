@@ -46,8 +46,5 @@ Partial Public Class ExamSessionApplicantViewModel
 
 
 
-    Protected Overloads Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
-
-    End Function
 
 End Class

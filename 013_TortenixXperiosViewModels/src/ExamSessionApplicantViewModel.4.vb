@@ -569,22 +569,6 @@ Partial Public Class ExamSessionApplicantViewModel
 
 #End Region
 #Region "Booker specific code"
-  ''' <summary>
-  ''' Returns without loading when there is no booker lookup or its code has no value. Otherwise it
-  ''' loads the first Booker_ContactLK entry of the lookup view model by the booker's contact ID,
-  ''' and only when that entry has no valid item. It needs LKExamSessionApplicantViewModel.
-  ''' </summary>
-  Public Async Function EnsureBooker_ContactLKLoadedAsync() As Task
-    Dim ContactLK As LKContactViewModel = Me.Booker_ContactLK
-    If ContactLK Is Nothing OrElse ContactLK.CodeHasValue = False Then
-      Return
-    End If
-    If Me.LKExamSessionApplicantViewModel.Booker_ContactLK(0).HasValidItem = False Then
-      Await Me.LKExamSessionApplicantViewModel.Booker_ContactLK(0).GetLookupItemAsync(ContactLK.CodeModel.ID)
-    End If
-
-  End Function
-
   <VSEditor("tblContact", "ContactName", MaxLength:=100)>
   Public ReadOnly Property Booker_ContactName As String
     Get

@@ -28,4 +28,29 @@ Partial Public Class ExamSessionApplicantViewModel
         Me.InitialiseViewModel()
     End Sub
 
+    Public Async Function UpdateLKDataAsync(ExamSessionApplicantProxy As ExamSessionApplicantProxy) As Task
+        Using StackFrame As New StackFrame(Me, Reflection.MethodBase.GetCurrentMethod)
+            ' The item model is reloaded from the proxy in place. Nothing happens when there is no
+            ' item model, and no property change is raised here.
+            If ItemModel IsNot Nothing Then
+                With DirectCast(ItemModel, ExamSessionApplicantModel)
+                    .Load(ExamSessionApplicantProxy)
+                End With
+            End If
+        End Using
+    End Function
+    ''' <summary>
+    ''' Each call replaces LKViewModel with a new lookup view model over an empty model. The result
+    ''' is always True.
+    ''' </summary>
+    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
+        Dim TokenSource As CancellationTokenSource
+        Using StackFrame As New StackFrame(Me)
+            TokenSource = StackFrame.TokenSource()
+            Dim m_LKExamSessionApplicantViewModel As New LKExamSessionApplicantViewModel With {.LKExamSessionApplicantModel = New LKExamSessionApplicantModel}
+            LKViewModel = m_LKExamSessionApplicantViewModel
+            Return True
+        End Using
+    End Function
+
 End Class

@@ -47,4 +47,25 @@ Partial Public Class ExamSessionApplicantViewModel
         Return applicantReply.ToServerReplyContext()
     End Function
 
+
+    ''' <summary>
+    ''' Points Item at the pupil's lookup row of the key that Key reads and loads that row
+    ''' (EnsurePupilID_PupilLKLoadedAsync): nothing is done without a key or while Item holds that
+    ''' key's row. Once the row is read, the bindings over it (PupilID_PupilLK, PupilID_DisplayName)
+    ''' are told; a failed read leaves Item without a row, so the next read tries again.
+    ''' </summary>
+    Private Function LoadAttachedItem(ByRef Item As LKPupilViewModel, Key As Func(Of Guid?)) As Task
+        Dim ID As Guid? = Key()
+        If ID Is Nothing OrElse (Item IsNot Nothing AndAlso Item.LKPupilModel IsNot Nothing AndAlso Item.ID = ID.Value) Then Return Task.CompletedTask
+        If Item Is Nothing OrElse Item.LKPupilModel IsNot Nothing Then Item = New LKPupilViewModel
+        Return LoadAttachedItemAsync(Item, ID.Value)
+    End Function
+
+    Private Async Function LoadAttachedItemAsync(Item As LKPupilViewModel, ID As Guid) As Task
+        If (Await Item.EnsureItemLoadedAsync(ID)).Success Then
+            RaisePropertyChanged("PupilID_PupilLK")
+            RaisePropertyChanged("PupilID_DisplayName")
+        End If
+    End Function
+
 End Class

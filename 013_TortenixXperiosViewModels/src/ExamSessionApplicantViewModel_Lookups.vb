@@ -5,6 +5,30 @@ Imports Tortenix.Xperios.Models
 Partial Public Class ExamSessionApplicantViewModel
 
 #Region "Looked Up By (Booker_ContactLK)"
+  Public Async Function EnsureBooker_ContactLKLoadedAsync() As System.Threading.Tasks.Task
+    ' The cached lookup is kept unless its ID differs from Booker. If either side is Nothing,
+    ' the comparison yields Nothing, which counts as a match and skips the reload. When nothing
+    ' is cached, Booker must hold a value, since .Value on an empty nullable throws.
+    If Me.m_Booker_ContactLK IsNot Nothing AndAlso Not (Me.m_Booker_ContactLK.ID <> Me.Booker).GetValueOrDefault() Then Exit Function
+    Dim contact_contactproxy As New DataProxy.ContactProxy(Me.UseMaster, False)
+    ' Better practice to get the ENTIRE record from the related 'post' table.
+    Dim contact_lkcontact_modelreplycontext As ServerLKModelReplyContext(Of LKContactModel) = Await contact_contactproxy.ContactLookupItemAsync(Me.Booker.Value)
+
+    ' On failure the previous lookup, if any, is left in place and no change events are raised.
+    If Not contact_lkcontact_modelreplycontext.Success Then
+      ' Failed to lookup contact.  Report error.
+      DisplayErrorMessage("Lookup Contact", contact_lkcontact_modelreplycontext.ErrorContext, Nothing)
+    Else
+      ' The backing field is set directly rather than through the setter, so both change events
+      ' are raised by hand. LookupPopulated is called only after the model is attached.
+      Me.m_Booker_ContactLK = New LKContactViewModel
+      Me.m_Booker_ContactLK.LKContactModel = contact_lkcontact_modelreplycontext.Model
+      Me.RaisePropertyChanged("Booker_ContactLK")
+      Me.RaisePropertyChanged("Booker_DisplayName")
+      Me.LookupPopulated("Booker_ContactLK")
+    End If
+
+  End Function
 #End Region
 
 #Region "Looked Up By (Debtor_DebtorLK)"

@@ -517,6 +517,18 @@ Partial Public Class HireViewModel
 
 #End Region 'Property Reference
 
+  Public Async Function EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
+    ' Loads only when nothing is cached or the cached line belongs to another ID. Callers that
+    ' need the lookup filled before reading it should await this rather than rely on the property
+    ' getter. When Term4InvoiceLineID is Nothing, the ID comparison is not True, so the load is
+    ' still called.
+    If m_Term4InvoiceLineID_DLInvoiceLineLK IsNot Nothing AndAlso m_Term4InvoiceLineID_DLInvoiceLineLK.ID = Me.Term4InvoiceLineID Then
+      'do nothing 
+    Else
+      Await LoadTerm4InvoiceLineID_DLInvoiceLineLKAsync()
+    End If
+  End Function
+
 
 #Region "Property Term4InvoiceLineID_DLInvoiceLineLK: tblDLInvoiceLine.ID "
 

@@ -292,6 +292,21 @@ Partial Public Class HireViewModel
 #End Region
 
 #Region "Term6InvoiceLineID_DLInvoiceLineLK"
+    ''' <summary>
+    ''' This is the awaitable way to get the Term6 lookup. It does nothing when there is no ID,
+    ''' or when the cached line already has the current ID. Otherwise it awaits the load, unlike
+    ''' the property getter, which only starts one.
+    ''' </summary>
+    Public Async Function EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
+        ' Unlike the getter, an empty ID leaves any cached line in place here.
+        If Not Term6InvoiceLineID.HasValue Then Exit Function
+        If m_Term6InvoiceLineID_DLInvoiceLineLK IsNot Nothing Then
+            ' This compares against the current ID, so a line cached for an earlier ID is
+            ' reloaded rather than reused.
+            If m_Term6InvoiceLineID_DLInvoiceLineLK.ID = Term6InvoiceLineID Then Exit Function  'Already ensured
+        End If
+        Await Term6InvoiceLineID_DLInvoiceLineLKLoadAsync()
+    End Function
     Public Property Term6InvoiceLineID_DLInvoiceLineLK As LKDLInvoiceLineViewModel
         Get
             If Term6InvoiceLineID.HasValue Then
@@ -300,12 +315,12 @@ Partial Public Class HireViewModel
                     ' different ID, a background load is started and the old line is returned
                     ' straight away, so the Term6 fields below can show the previous line's
                     ' values until that load completes.
-                    If m_Term6InvoiceLineID_DLInvoiceLineLK.ID <> Term6InvoiceLineID Then Call Task.Run(Function() EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync())
+                    If m_Term6InvoiceLineID_DLInvoiceLineLK.ID <> Term6InvoiceLineID Then Call Task.Run(Async Function() Await Term6InvoiceLineID_DLInvoiceLineLKLoadAsync())
                 Else
                     ' When there is an ID but nothing is cached yet, this returns Nothing
                     ' while the load runs in the background. Readers that need real values
                     ' should await EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync first.
-                    Call Task.Run(Function() EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync())
+                    Call Task.Run(Async Function() Await Term6InvoiceLineID_DLInvoiceLineLKLoadAsync())
                 End If
             Else
                 ' With no ID, the cached line is dropped, so every Term6 field below reads

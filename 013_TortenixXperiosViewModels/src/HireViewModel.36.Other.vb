@@ -85,6 +85,19 @@ Partial Public Class HireViewModel
         Return Await HireStudyCentreViewModel.LoadLookupCentreAsync()
     End Function
 
+    Public Async Function LoadHireRemissionEvidenceAsync() As Task(Of ServerReplyContext)
 
+        ' A new collection replaces any earlier one on each call. Evidence rows are matched from
+        ' this RemissionApplicationID to the evidence "ID".
+        RemissionEvidenceViewModelCollection = New RemissionEvidenceViewModelCollection(Me,
+                                                                                      "uftPupilRemissionApplication",
+                                                                                      NameOf(BaseModelDataSet.tblRemissionEvidence),
+                                                                                      NameOf(RemissionApplicationID),
+                                                                                      "ID")
+
+        Dim operation = Await RemissionEvidenceViewModelCollection.LoadAsync(ApplyViewForUser:=True)
+
+        Return operation
+    End Function
 
 End Class

@@ -62,6 +62,23 @@ Public Partial Class HireViewModel
         Return oServerReplyContext
     End Function
 
+    Protected Async Function LoadTeacherContactAsync() As Task(Of ServerReplyContext)
+        Dim oServerReplyContext As New ServerReplyContext
+
+        ' With no TeacherID nothing is loaded and a new ServerReplyContext is returned; a
+        ' failed lookup keeps the view model, so it is not retried.
+        If m_TeacherContactViewModel Is Nothing AndAlso TeacherID IsNot Nothing Then
+            m_TeacherContactViewModel = New ContactViewModel(RootViewModel, Me, True) With {.ID = TeacherID.Value}
+            oServerReplyContext = Await m_TeacherContactViewModel.GetLookupItemAsync()
+
+            If oServerReplyContext.Success Then
+                RaisePropertyChanged("TeacherContactViewModel")
+            Else
+                BaseViewModel.DisplayErrorMessage("LoadAsync Teacher Contact Lookup", oServerReplyContext.ErrorContext, True, Nothing)
+            End If
+        End If
+        Return oServerReplyContext
+    End Function
 
 
 End Class

@@ -347,13 +347,6 @@ Partial Public Class HireViewModel
 
 #Region "Primary public methods"
 
-    Protected Overrides Sub InitLookupViewModel()
-        ' Each call builds a new LKHireViewModel over an empty LKHireModel. LKHireViewModel
-        ' casts LKViewModel back to this type, so another lookup type here would make that
-        ' cast throw.
-        LKViewModel = New LKHireViewModel With {.LKHireModel = New LKHireModel()}
-    End Sub
-
 #End Region
 
 

@@ -125,15 +125,13 @@ Partial Public Class HireViewModel
 #End Region
 
   ''' <summary>
-  ''' Await the lookups above, so callers resume once the linked record is in place. With no ID set
-  ''' there is nothing to load.
+  ''' The term 6 invoice line of Term6InvoiceLineID read (the getter's and
+  ''' EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync's load), awaiting the lookup above; True
+  ''' once a line is held.
   ''' </summary>
-  Public Async Function EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
-    If Me.Term4InvoiceLineID.HasValue Then Await OnTerm4InvoiceLineIDChanged()
-  End Function
-
-  Public Async Function EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
-    If Me.Term6InvoiceLineID.HasValue Then Await OnTerm6InvoiceLineIDChanged()
+  Private Async Function Term6InvoiceLineID_DLInvoiceLineLKLoadAsync() As Task(Of Boolean)
+    Await OnTerm6InvoiceLineIDChanged()
+    Return m_Term6InvoiceLineID_DLInvoiceLineLK IsNot Nothing
   End Function
 
   Public Async Function EnsureProgressedFrom_HireLKLoadedAsync() As Task

@@ -91,4 +91,21 @@ Partial Public Class HireViewModel
 
     End Function
 
+    Public Overrides Async Function UpdateAsync() As Task(Of ServerReplyContext)
+
+        Dim lReply As ServerReplyContext
+
+        ' When assignments exist, the save goes through the assignment collection with
+        ' UpdateAll and the base update is not called. The collection's reply is returned
+        ' instead.
+        If HireAssignmentViewModelCollection IsNot Nothing Then
+            lReply = Await HireAssignmentViewModelCollection.UpdateListAsync(ObjectStateActionEnum.UpdateAll)
+        Else
+            lReply = Await MyBase.UpdateAsync()
+        End If
+
+        Return lReply
+
+    End Function
+
 End Class

@@ -147,6 +147,37 @@ Public Partial Class HireViewModel
     End Function
 
 
+    Public Async Function EnsureBooker_BookerLKLoadedAsync() As Task
+
+        ' The lookup is fetched when nothing is cached or when the cached ID no longer matches
+        ' Booker, so changing Booker forces a reload.
+        If (Me.m_Booker_BookerLK Is Nothing OrElse Me.m_Booker_BookerLK.ID <> Me.Booker) Then
+
+            Dim objServerReply = Await New BookerProxy(Me.UseMaster, False).BookerLookupItemAsync(Me.Booker.Value)
+
+            ' On failure the error is shown instead of thrown, and the old cached lookup stays, so
+            ' a later call tries again.
+            If (Not objServerReply.Success) Then
+
+                BaseViewModel.DisplayErrorMessage("Lookup Booker", objServerReply.ErrorContext, Nothing)
+
+            Else
+
+                Me.m_Booker_BookerLK = New LKBookerViewModel With {.LKBookerModel = objServerReply.Model}
+
+                ' Both properties are raised so bindings to the lookup and to the display name
+                ' refresh.
+                Me.RaisePropertyChanged(NameOf(Me.Booker_BookerLK))
+                Me.RaisePropertyChanged(NameOf(Me.Booker_DisplayName))
+
+                Me.LookupPopulated(NameOf(Me.Booker_BookerLK))
+
+            End If
+
+        End If
+
+    End Function
+
     Public Async Function LoadBooker_BookerLKAsync() As Task
 
         Await Me.EnsureBooker_BookerLKLoadedAsync()
@@ -177,9 +208,13 @@ Public Partial Class HireViewModel
 
     End Function
 
+    ''' <summary>
+    ''' Reads the term 4 invoice line of Term4InvoiceLineID (OnTerm4InvoiceLineIDChanged); with no ID
+    ''' there is nothing to read.
+    ''' </summary>
     Public Async Function LoadTerm4InvoiceLineID_DLInvoiceLineLKAsync() As Task
 
-        Await Me.EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync()
+        If Me.Term4InvoiceLineID.HasValue Then Await OnTerm4InvoiceLineIDChanged()
 
     End Function
 

@@ -4,20 +4,6 @@ Imports Tortenix.Xperios.Core
 
 Partial Public Class HireViewModel
 
-	''' <summary>
-	''' Loads the booker lookup item for Booker unless the one held is already that booker's, so
-	''' calling this after a load does nothing. It reads the field, not Booker_BookerLK, whose getter
-	''' starts this load.
-	''' </summary>
-	Public Async Function EnsureBooker_BookerLKLoadedAsync() As Task
-		If Booker.HasValue AndAlso (m_Booker_BookerLK Is Nothing OrElse m_Booker_BookerLK.ID <> Booker) Then
-			Dim Reply = Await New DataProxy.BookerProxy(UseMaster, False).BookerLookupItemAsync(Booker.Value)
-			If Reply.Success AndAlso Reply.Model IsNot Nothing Then
-				m_Booker_BookerLK = New LKBookerViewModel With {.LKBookerModel = Reply.Model}
-				RaisePropertyChanged("Booker_BookerLK")
-			End If
-		End If
-	End Function
 	<VSEditor("tblContact", "ContactName", MaxLength:=100)>
 	Public ReadOnly Property Booker_ContactName As String
 		Get

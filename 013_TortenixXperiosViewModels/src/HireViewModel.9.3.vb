@@ -282,7 +282,14 @@ Partial Public Class HireViewModel
 
 
 #Region "Load LK ViewModel"
-
+    ''' <summary>
+    ''' The lookup view model starts with an empty LKHireModel. LoadLookupsAsync fills it later.
+    ''' </summary>
+    Protected Overrides Sub InitLookupViewModel()
+        Dim MyLK As New LKHireViewModel
+        MyLK.LKHireModel = New LKHireModel
+        LKViewModel = MyLK
+    End Sub
 
 #End Region
 

@@ -2610,32 +2610,6 @@ Public Class LKContactViewModel
         Return New ServerReplyContext()
     End Function
 
-    ''' <summary>
-    ''' The contact's row, whose ID is the contact's key (code).
-    ''' </summary>
-    Public ReadOnly Property CodeModel As LKContactModel
-        Get
-            Return LKContactModel
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' True when the view model holds a contact's key.
-    ''' </summary>
-    Public ReadOnly Property CodeHasValue As Boolean
-        Get
-            Return LKContactModel IsNot Nothing AndAlso LKContactModel.ID <> Guid.Empty
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' True once the contact's row is held.
-    ''' </summary>
-    Public ReadOnly Property HasValidItem As Boolean
-        Get
-            Return LKContactModel IsNot Nothing
-        End Get
-    End Property
 
     ''' <summary>
     ''' Fetches the linked Zendevio contact for ZendevioContactID. It is private and is started only

@@ -23,4 +23,18 @@ Partial Public Class PupilViewModel
         Return MyBase.AfterRefreshItemAsync
     End Function
 
+    Public Overrides Function AfterSaveItemAsync() As Task(Of ServerReplyContext)
+        ' Once the contact has saved, the flyin panel closes, the mode returns to MaintainPupil
+        ' and the toolbar is rebuilt to match the new mode.
+        AddHandler ContactViewModel.AfterSave, Sub()
+                                                   DisplayContainerViewModel.FlyinPanelShow = False
+
+                                                   'Clear down the contact View Model
+                                                   ViewModelMode = PupilViewModel.ViewModelModeEnum.MaintainPupil
+
+                                                   ToolbarCoordinator.RefreshToolbarOnce()
+                                               End Sub
+        Return MyBase.AfterSaveItemAsync()
+    End Function
+
 End Class

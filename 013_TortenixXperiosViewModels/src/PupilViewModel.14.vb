@@ -383,15 +383,6 @@ Partial Public Class PupilViewModel
     End Function
 
 
-    Public Overrides Function AfterGetItemAsync() As Task(Of ServerReplyContext)
-        ' Item (re)loaded: the toolbar is rebuilt for the refreshed record.
-        RefreshToolbar()
-        Return MyBase.AfterGetItemAsync
-    End Function
-
-    Public Overrides Function SetDefaultsAsync() As Task(Of Boolean)
-        Return MyBase.SetDefaultsAsync()
-    End Function
 
 #End Region
 

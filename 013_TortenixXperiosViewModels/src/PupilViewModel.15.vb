@@ -53,6 +53,17 @@ Partial Public Class PupilViewModel
 
     End Function
 
+    Public Overrides Async Function AfterGetItemAsync() As Task(Of ServerReplyContext)
+        Dim rc As ServerReplyContext
+        ' Item (re)loaded: the toolbar is rebuilt for the refreshed record.
+        RefreshToolbar()
+        ' Schools are loaded before the base step runs.
+        rc = Await Me.LoadPupilSchoolsAsync
+
+        rc = Await MyBase.AfterGetItemAsync()
+
+        Return rc
+    End Function
 
 
     Public Overrides Async Function AfterUpdateProcessUserCodeAsync() As Task(Of ServerReplyContext)
@@ -101,7 +112,24 @@ Partial Public Class PupilViewModel
 
     End Function
 
+    Public Overrides Async Function SetDefaultsAsync() As Task(Of Boolean)
+        ' Clears the collections and their loaded flags so a new record loads its lists again
+        ' when its tabs are opened.
+        Me.AuditionApplicantViewModelCollection = Nothing
+        Me.EventDelegateViewModelCollection = Nothing
+        Me.ExamSessionApplicantViewModelCollection = Nothing
+        Me.StudyMemberViewModelCollection = Nothing
+        Me.ExamRecordViewModelCollection = Nothing
+        Me.ExamRecordLoaded = False
+        Me.ApplicantsLoaded = False
 
+        'always individial
+        Me.ContactViewModel.ZendevioContactModel = Nothing
+        ' A pupil is always an individual, so the school contact link is cleared.
+        Me.ContactViewModel.Individual = True
+        Return Await MyBase.SetDefaultsAsync()
+
+    End Function
 
 
 End Class

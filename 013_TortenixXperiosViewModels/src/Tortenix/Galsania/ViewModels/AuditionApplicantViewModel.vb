@@ -339,6 +339,32 @@ Namespace Global.Tortenix.Xperios.ViewModels
 
 
 
+
+        Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
+            Dim serverRC As ServerReplyContext
+
+            serverRC = New ServerReplyContext
+            serverRC.Success = True
+
+            Return serverRC
+        End Function
+
+
+        Public Function AddAuditionApplicantItem() As AuditionApplicantItemViewModel
+            Dim auditionapplicantitemmodel As AuditionApplicantItemModel
+
+            ' ItemModel must be loaded. The new item model is added to it first, and the view
+            ' model built for it attaches itself to the item collection.
+            auditionapplicantitemmodel = ItemModel.AddAuditionApplicantItem
+            Dim auditionapplicantitemviewmodel = New AuditionApplicantItemViewModel(Me.AuditionApplicantItemViewModelCollection, True, auditionapplicantitemmodel,, True)
+            Modified = True
+            ' The refresh makes the new item the current record, so
+            ' CurrentAuditionApplicantItemViewModel returns it afterwards.
+            AuditionApplicantItemViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.SetCurrentRecord)
+            Return auditionapplicantitemviewmodel
+
+        End Function
+
     End Class
 
 End Namespace
