@@ -61,7 +61,7 @@ Partial Public Class AuditionApplicantItemViewModelCollection
         For Each Item In ItemList
             ' Match on AuditionApplicantItem so a model already in the list is updated in place rather
             ' than added again; if several share the key, only the first is updated.
-            Dim vmItem As AuditionApplicantItemViewModel = Me.VmList.Where(Function(li) li.ID = Item.AuditionApplicantItem).FirstOrDefault
+            Dim vmItem As AuditionApplicantItemViewModel = Me.VmList.Where(Function(li) li.AuditionApplicantItem = Item.AuditionApplicantItem).FirstOrDefault
 
             If vmItem Is Nothing Then
                 vmItem = New AuditionApplicantItemViewModel(Me, True, Item, Nothing, False)
