@@ -44,7 +44,7 @@ Partial Public Class ActivityPlanAndImportTests
 
     <Fact>
     Public Async Function TwoPlansOnDifferentDaysAreDiarisedOverTheirTermPassingItsHoliday() As Task
-        Await PickDatabaseAsync()
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim School = Await SeedSchoolAsync()
         ' A summer term of four weeks whose second Monday is the early May bank holiday.
         Dim EarlyMay = Enumerable.Range(1, 7).Select(Function(d) New Date(ThisYear.AcademicYearNo + 1, 5, d)).Single(Function(d) d.DayOfWeek = DayOfWeek.Monday)
