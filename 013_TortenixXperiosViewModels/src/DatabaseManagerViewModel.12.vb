@@ -118,6 +118,8 @@ Partial Public Class DatabaseManagerViewModel
                     DisplayErrorMessage("Start Console", result.ErrorContext, True, Nothing)
                     Cancelled = False
                 End If
+                ' The database is open: the picker that showed this view model closes (winSplash's GetConnection).
+                CloseAction?.Invoke()
             End If
         End If
     End Function
