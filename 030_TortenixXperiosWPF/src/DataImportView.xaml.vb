@@ -1,5 +1,5 @@
 ''' <summary>
-''' The markup declares only the empty CentrePanel, so this view has no visible content of its own.
+''' The import wizard's stages, each bound to DataImportViewModel; the markup holds all of it.
 ''' </summary>
 Public Class DataImportView
 	Inherits UserControlBaseView
