@@ -4,10 +4,6 @@ Public Class winDebugOptions
 
     Sub New()
 
-        ' This call is required by the designer.
-        InitializeComponent()
-
-        ' Add any initialization after the InitializeComponent() call.
         Try ' Load the Styles
             ' WPF searches merged dictionaries last-added first, so Tortenix.xaml wins over the
             ' dark file on duplicate keys.
@@ -17,6 +13,10 @@ Public Class winDebugOptions
             ' Failure is reported, not rethrown; the window still opens.
             MsgBox("Error loading Styles - " + ex.Message)
         End Try
+
+        ' This call is required by the designer. The styles are merged first, as the markup's StaticResource
+        ' keys are looked up while it loads.
+        InitializeComponent()
 
     End Sub
 
