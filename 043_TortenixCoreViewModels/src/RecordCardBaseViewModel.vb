@@ -876,8 +876,10 @@ Partial Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBase
                 If Reply.Success Then Reply = Await SaveDataAsync()
                 Return Reply.ToCommandReplyContext(True)
             Case "AddRecord"
-                Await AddAsync()
-                Return New CommandReplyContext(True)
+                ' Add answers False where no new record was made (the user kept the changed one, or the
+                ' card refused its defaults); the toolbar shows that failure.
+                If Await AddAsync() Then Return New CommandReplyContext(True)
+                Return New CommandReplyContext("Add New Record", New ErrorContext("The new record was not added") With {.Title = "Add New Record"})
             Case "DeleteRecord"
                 Return (Await Delete(DisplayName)).ToCommandReplyContext(True)
         End Select
