@@ -1024,8 +1024,10 @@ Partial Public Class ConsoleViewModel
 				DisplayContainerViewModel.SetMainPanel(CType(myPanel, IDisplayPanelChild), RecordCardVM, SelectedMenuItem.ItemKey)
 				RecordCardVM.SetRootViewModel(RecordCardVM)
 				RecordCardVM.ToolbarCoordinator.RefreshToolbarInline()
+				' A list that fails to load is left empty; its error is shown as the console's other loads show theirs.
 				Task.Run(Async Function()
-							 Await LKVM.InitialLoadLookupItemsAsync()
+							 Dim Loaded = Await LKVM.InitialLoadLookupItemsAsync()
+							 If Not Loaded.Success Then DisplayErrorMessage(LoadLookup_Label, Loaded.ErrorContext, True, Nothing)
 						 End Function)
 				' The mode switches only after every piece has loaded, so the early exits above
 				' leave DisplayMode unchanged.
