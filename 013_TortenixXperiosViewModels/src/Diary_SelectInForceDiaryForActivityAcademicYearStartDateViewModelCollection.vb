@@ -113,7 +113,14 @@ Public Partial Class Diary_SelectInForceDiaryForActivityAcademicYearStartDateVie
 
 #Region "Collection Data Population"
 
+    ''' <summary>
+    ''' The reply of the last load (GetItemsAsync), failed or not.
+    ''' </summary>
+    Public Property LastServerReplyContext As ServerReplyContext
+
     Private Async Function LoadListAsync(ServerReply As ServerModelListReplyContext(Of Diary_SelectInForceDiaryForActivityAcademicYearStartDateModel)) As Task
+        ' The reply is kept before the Success check, so a failed reply is also recorded.
+        Me.LastServerReplyContext = ServerReply
         If ServerReply.Success Then
             ' The list is cleared only on success, so a failed load leaves the earlier entries in
             ' place.

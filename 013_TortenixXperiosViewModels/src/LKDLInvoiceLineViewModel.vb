@@ -1809,5 +1809,16 @@ Public Class LKDLInvoiceLineViewModel
         Return New ServerReplyContext
     End Function
 
+    ''' <summary>
+    ''' Reads the line it holds (its ID) again from the server, so its values are the stored ones
+    ''' (TuitionApplicantViewModel.EnsureTerm1InvoiceLineID_DLInvoiceLineLKLoadedAsync); a failed
+    ''' read keeps the model it has.
+    ''' </summary>
+    Public Async Function LoadAsync() As Task(Of ServerReplyContext)
+        Dim crResult = Await (New DLInvoiceLineProxy).DLInvoiceLineLookupItemAsync(Me.ID)
+        If Not crResult.Success Then Return crResult.ToServerReplyContext
+        Me.LKDLInvoiceLineModel = crResult.Model
+        Return New ServerReplyContext
+    End Function
 
 End Class

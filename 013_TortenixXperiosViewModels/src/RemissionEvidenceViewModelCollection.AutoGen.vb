@@ -18,6 +18,14 @@ Public Class RemissionEvidenceViewModelCollection
 
 #Region "Constructor"
     ''' <summary>
+    ''' A list on its own, with no root or parent view model (the remission evidence a tuition
+    ''' application reads, EnsureRemissionEvidenceLoadedAsync); its caller initialises it.
+    ''' </summary>
+    Sub New()
+        Me.ComplexViewModel = False
+    End Sub
+
+    ''' <summary>
     ''' IsDependancyViewModel defaults to True, so the Get methods load lookups only when a caller
     ''' passes False.
     ''' </summary>

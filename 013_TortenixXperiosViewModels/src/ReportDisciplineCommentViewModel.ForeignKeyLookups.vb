@@ -31,4 +31,12 @@ Partial Public Class ReportDisciplineCommentViewModel
         End Set
     End Property
 
+    ''' <summary>
+    ''' Links this row to the comment chosen in the lookup list (ReportComment_ReportCommentLK
+    ''' and its key), as ReportDisciplineViewModel does for the row it adds on a selection.
+    ''' </summary>
+    Public Sub SetReportCommentLKViewModel(LKReportCommentViewModel As LKReportCommentViewModel)
+        Me.ReportComment_ReportCommentLK = LKReportCommentViewModel
+    End Sub
+
 End Class

@@ -30,4 +30,12 @@ Partial Public Class ReportDisciplineTechniqueViewModel
         End Set
     End Property
 
+    ''' <summary>
+    ''' Links this row to the technique chosen in the lookup list (ReportTechnique_ReportTechniqueLK
+    ''' and its key), as ReportDisciplineViewModel does for the row it adds on a selection.
+    ''' </summary>
+    Public Sub SetReportTechniqueLKViewModel(LKReportTechniqueViewModel As LKReportTechniqueViewModel)
+        Me.ReportTechnique_ReportTechniqueLK = LKReportTechniqueViewModel
+    End Sub
+
 End Class

@@ -781,7 +781,7 @@ Public Class ReportDisciplineViewModel
             Dim ReportDisciplineTechniqueViewModel = ReportDisciplineViewModel.AddReportDisciplineTechnique
 
             'When we add it we need to ensure that the LKViewModel is set to prevent it from undoing the selection
-            ReportDisciplineTechniqueViewModel.ReportTechnique_ReportTechniqueLK = LKReportTechniqueViewModel
+            ReportDisciplineTechniqueViewModel.SetReportTechniqueLKViewModel(LKReportTechniqueViewModel)
 
         Else
             '3) If removed the delete the DisciplineTechnique Record
@@ -798,8 +798,11 @@ Public Class ReportDisciplineViewModel
             ' current first.
             ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.CurrentListViewModel = ReportDisciplineTechniqueViewModel
 
-            ' The link row is marked deleted and stays current.
-            ReportDisciplineTechniqueViewModel.ItemModelBase.MarkAllAsDeleted()
+            ' When RemoveCurrentRecord returns False, the link row and the collection are left as
+            ' they are.
+            If Me.ReportDisciplineTechniqueViewModelCollection.RemoveCurrentRecord(True) = False Then
+                Exit Function
+            End If
 
             If ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.CurrentListViewModel Is Nothing Then
                 ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.VmList.Remove(CType(ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.CurrentListViewModel, ReportDisciplineTechniqueViewModel))
@@ -821,7 +824,7 @@ Public Class ReportDisciplineViewModel
             Dim ReportDisciplineCommentViewModel = ReportDisciplineViewModel.AddReportDisciplineComment
 
             'When we add it we need to ensure that the LKViewModel is set to prevent it from undoing the selection
-            ReportDisciplineCommentViewModel.ReportComment_ReportCommentLK = LKReportCommentViewModel
+            ReportDisciplineCommentViewModel.SetReportCommentLKViewModel(LKReportCommentViewModel)
 
         Else
             '3) If removed the delete the DisciplineComment Record
@@ -835,7 +838,9 @@ Public Class ReportDisciplineViewModel
 
             ReportDisciplineViewModel.ReportDisciplineCommentViewModelCollection.CurrentListViewModel = ReportDisciplineCommentViewModel
 
-            ReportDisciplineCommentViewModel.ItemModelBase.MarkAllAsDeleted()
+            If Me.ReportDisciplineCommentViewModelCollection.RemoveCurrentRecord(True) = False Then
+                Exit Function
+            End If
 
             ' The row that was current is taken out of VmList. The last remaining row then becomes
             ' current, or Nothing when the list is empty.

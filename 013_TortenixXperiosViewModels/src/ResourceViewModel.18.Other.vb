@@ -140,7 +140,7 @@ Partial Public Class ResourceViewModel
         ' Takes the ID of whichever teacher is currently selected in the lookup.
         Me.TeacherID = GetLKContactViewModelCollection("Teacher").CurrentLKModel.ID
         DisplayContainerViewModel.FlyinPanelShow = False
-        Me.RaisePropertyChanged("TeacherID_DisplayName")
+        Me.RaisePropertyChanged(NameOf(Me.TeacherID_DisplayName))
     End Sub
 
 #End Region
@@ -148,7 +148,7 @@ Partial Public Class ResourceViewModel
         ' Takes the ID of whichever school is currently selected in the lookup.
         Me.SchoolID = GetLKContactViewModelCollection("School").CurrentLKModel.ID
         Me.DisplayContainerViewModel.FlyinPanelShow = False
-        Me.RaisePropertyChanged("SchoolID_DisplayName")
+        Me.RaisePropertyChanged(NameOf(Me.SchoolID_DisplayName))
     End Sub
 #Region "IPupilActivityServiceViewModel"
 

@@ -18,7 +18,7 @@ Partial Public Class SLAViewModel
             Else
                 ContactIDNavigation = Me.ContactLK.FirstOrDefault(Function(FindItem As LKContactViewModel) FindItem.ContactID = ContactIDNavigation.ContactID)
             End If
-            RaisePropertyChanged("ContactIDNavigation")
+            RaisePropertyChanged(NameOf(ContactIDNavigation))
         End If
     End Function
 
@@ -33,7 +33,7 @@ Partial Public Class SLAViewModel
             Else
                 SignedByNavigation = Me.ContactLK.FirstOrDefault(Function(FindItem As LKContactViewModel) FindItem.ContactID = SignedByNavigation.ContactID)
             End If
-            RaisePropertyChanged("SignedByNavigation")
+            RaisePropertyChanged(NameOf(SignedByNavigation))
         End If
     End Function
 

@@ -84,10 +84,13 @@ Public Partial Class TuitionApplicantViewModel
     End Property
 
     ''' <summary>
-    ''' Loads the lookup that all Booker_* values read from, keyed by Booker.
+    ''' Loads the lookup that all Booker_* values read from, keyed by Booker_BookerLKID. The id is
+    ''' read before the await, so the load uses the key current at call time.
     ''' </summary>
     Public Async Function EnsureBooker_BookerLKLoadedAsync() As Task
-        Await Me.GetBooker_BookerLKAsync()
+        ' Nullable: a booker with no id passes Nothing on to LKLoadAsync.
+        Dim LookupKey As Guid? = Me.Booker_BookerLKID
+        Await Me.LKLoadAsync("Booker_BookerLK", LookupKey)
     End Function
     ''' <summary>
     ''' Table, column and MaxLength describe the tblContact column behind this field. Keep them
@@ -973,10 +976,13 @@ Public Partial Class TuitionApplicantViewModel
 
     ''' <summary>
     ''' Same loading pattern as the booker. VenueContactID_ContactName reads from
-    ''' VenueContactID_ContactLK, keyed by VenueContactID.
+    ''' VenueContactID_ContactLK, keyed by VenueContactIDLKID.
     ''' </summary>
     Public Async Function EnsureVenueContactID_ContactLKLoadedAsync() As Task
-        Await Me.GetVenueContactID_ContactLKAsync()
+        ' Read before the await, so a later change to VenueContactIDLKID needs another call before
+        ' the venue values follow it.
+        Dim LookupKey As Guid? = Me.VenueContactIDLKID
+        Await Me.LKLoadAsync("VenueContactID_ContactLK", LookupKey)
     End Function
     ''' <summary>
     ''' Same column and MaxLength as Booker_ContactName, reached through the venue contact lookup

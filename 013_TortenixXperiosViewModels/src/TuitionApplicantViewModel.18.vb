@@ -528,6 +528,20 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
+    ''' <summary>
+    ''' Loads the first-term invoice line lookup only when one is present with a non-empty TransID.
+    ''' Otherwise the call completes without doing anything. The Term1InvoiceLineID_ getters below
+    ''' read the lookup as it stands and never call LoadAsync themselves.
+    ''' </summary>
+    Public Async Function EnsureTerm1InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
+        ' A lookup object whose TransID is Guid.Empty is skipped, so it is never loaded through
+        ' this method.
+        If Me.Term1InvoiceLineID_DLInvoiceLineLK IsNot Nothing AndAlso Me.Term1InvoiceLineID_DLInvoiceLineLK.TransID <> Guid.Empty Then
+            Dim TmpObj As LKDLInvoiceLineViewModel = Me.Term1InvoiceLineID_DLInvoiceLineLK
+            If TmpObj Is Nothing Then Return
+            Await TmpObj.LoadAsync()
+        End If
+    End Function
 
 #Region "Term1InvoiceLineID.Term1InvoiceLineID_TransID"
     <Tortenix.Xperios.Core.VSEditor("tblDLInvoiceLine", "TransID")>

@@ -254,8 +254,6 @@ Partial Public Class TuitionApplicantViewModel
     End Get
     End Property
     
-    Public Async Function EnsureProgressedFrom_TuitionApplicantLKLoadedAsync() As Task
-    End Function
     ''' <summary>
     ''' These fields read from the earlier application this record progressed from. Every value is
     ''' Nothing or a fallback when ProgressedFrom_TuitionApplicantLK is Nothing.

@@ -14,6 +14,14 @@ Partial Public Class TuitionApplicantViewModel
 
 
     ''' <summary>
+    ''' Starts loading the linked earlier application. The lookup is identified by the property's
+    ''' name, and NameOf keeps that key in step if the property is renamed.
+    ''' </summary>
+    Public Function EnsureProgressedFrom_TuitionApplicantLKLoadedAsync() As Task
+        Return EnsureLookupViewModelIsLoadedAsync(NameOf(ProgressedFrom_TuitionApplicantLK))
+    End Function
+
+    ''' <summary>
     ''' The linked earlier application. It is cached in m_ProgressedFrom_TuitionApplicantLK and kept
     ''' in step with ProgressedFrom.
     ''' </summary>
@@ -25,7 +33,7 @@ Partial Public Class TuitionApplicantViewModel
             ' before the cache matches starts another load.
             If ProgressedFrom.HasValue Then
                 If m_ProgressedFrom_TuitionApplicantLK Is Nothing OrElse m_ProgressedFrom_TuitionApplicantLK.ID <> ProgressedFrom.Value Then
-                    Task.Run(Function() GetProgressedFrom_TuitionApplicantLKAsync())
+                    Task.Run(Function() EnsureProgressedFrom_TuitionApplicantLKLoadedAsync())
                 End If
             Else
                 ' With no ProgressedFrom the cache is dropped, so a previously linked application

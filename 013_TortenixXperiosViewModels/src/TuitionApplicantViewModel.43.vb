@@ -750,12 +750,6 @@ Partial Public Class TuitionApplicantViewModel
     End Property
 
     ''' <summary>
-    ''' If the LK object hasn't been loaded and the Lookup Cell value isn't null the loads the LK object and sets the link fields
-    ''' </summary>
-    Public Async Function EnsureTransferedFrom_TuitionApplicantLKLoadedAsync() As Task
-    End Function
-
-    ''' <summary>
     ''' A unique identifier to hold the pupils ID
     ''' </summary>
     ''' <value>After determining that we have a LK object we just return the value from the linked LK object.  If we don't have a LK Object

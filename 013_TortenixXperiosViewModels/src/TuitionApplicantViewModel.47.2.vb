@@ -59,6 +59,77 @@ Partial Public Class TuitionApplicantViewModel
 
 #End Region
 #Region "Accessor method"
+    ''' <summary>
+    ''' Loads the application this one was transferred from into
+    ''' m_TransferedFrom_TuitionApplicantLK and returns only when that is done. If the field
+    ''' already holds the same ID, nothing is queried. If TransferedFrom is Nothing, the field
+    ''' is cleared.
+    ''' </summary>
+    Public Async Function EnsureTransferedFrom_TuitionApplicantLKLoadedAsync() As Task
+        If TransferedFrom IsNot Nothing Then
+            If m_TransferedFrom_TuitionApplicantLK Is Nothing OrElse m_TransferedFrom_TuitionApplicantLK.ID <> TransferedFrom.Value Then
+
+                ' In this program the table of applications is the class, which holds the rows' shared
+                ' lookup cache (TuitionApplicantViewModel.TableLK); the row itself stands for it.
+                Dim tableViewModel As TuitionApplicantViewModel = Me
+                If tableViewModel IsNot Nothing Then
+                    Dim LKCacheCol As TablesLKCacheCollection = tableViewModel._TransferedFrom_TuitionApplicantLKTableLKCache
+
+                    ' The cache is tried first so that rows transferred from the same
+                    ' application share one instance and one query. A miss sets the field to
+                    ' Nothing, which the next step relies on.
+                    m_TransferedFrom_TuitionApplicantLK = LKCacheCol.GetCache(TransferedFrom)
+
+                    If m_TransferedFrom_TuitionApplicantLK Is Nothing Then
+                        ' Any TransferedFrom_ property that reads a new field from the lookup
+                        ' needs that column added here and in the matching list inside the
+                        ' property getter. Otherwise the row loaded here will not carry it.
+                        Dim mySelectStatement As New SelectStatement("vwTuitionApplicant", False, "")
+                        With mySelectStatement
+                            .AddSingleCriteria("ID", OperandConstants.Equals, TransferedFrom)
+                            mySelectStatement.AddColumn("ID")
+                            mySelectStatement.AddColumn("ApplicationType")
+                            mySelectStatement.AddColumn("DisplayName")
+                            mySelectStatement.AddColumn("PupilID")
+                            mySelectStatement.AddColumn("Booker")
+                            mySelectStatement.AddColumn("ServiceType")
+                            mySelectStatement.AddColumn("VenueContactID")
+                            mySelectStatement.AddColumn("Debtor")
+                            mySelectStatement.AddColumn("ActivityPlan")
+                            mySelectStatement.AddColumn("ApplicationDateTime")
+                            mySelectStatement.AddColumn("ApplicationRef")
+                            mySelectStatement.AddColumn("Status")
+
+                            Dim oTable As Tortenix.Core.DataProxy.Table = Await _TortenixContext.RunSelectStatementReturnTableAsync(mySelectStatement)
+                            ' Only exactly one matching row is used. With zero rows, or more
+                            ' than one, the field stays Nothing and nothing is cached, so the
+                            ' next call queries again.
+                            If oTable IsNot Nothing AndAlso oTable.Count = 1 Then
+                                Dim dr As TablesLK.DataRow = CType(oTable.Rows(0), TablesLK.DataRow)
+
+                                m_TransferedFrom_TuitionApplicantLK = New LKTuitionApplicantViewModel(Nothing, dr, _TortenixContext, UserSecurityGroups, tableViewModel._TransferedFrom_TuitionApplicantLKTableLKCache)
+                                m_TransferedFrom_TuitionApplicantLK.LoadFromRow(dr)
+                                ' Adding to the shared cache lets later rows with the same
+                                ' TransferedFrom take the cache branch instead of querying.
+                                tableViewModel._TransferedFrom_TuitionApplicantLKTableLKCache.AddCache(m_TransferedFrom_TuitionApplicantLK)
+                            End If
+
+                        End With
+                    Else
+                        ' A cache hit still calls Load on the shared instance, so every row
+                        ' that picks it up calls it again.
+                        m_TransferedFrom_TuitionApplicantLK.Load()
+                    End If
+
+
+                End If
+            End If
+        Else
+            ' With no TransferedFrom there is nothing to load, so any previously loaded
+            ' application is dropped.
+            m_TransferedFrom_TuitionApplicantLK = Nothing
+        End If
+    End Function
 
     ''' <summary>
     ''' Reading this property never waits for the database. It returns whatever is in the field

@@ -141,4 +141,128 @@ Partial Public Class TuitionApplicantViewModel
         Return Await ReschedulePupilDiaryAsync()
     End Function
 
+    ''' <summary>
+    ''' Filter the lookup list so that only rates appropriate for the activity or plan are available.
+    ''' </summary>
+    ''' <returns></returns>
+    Public Overrides Function FilterLookup(Of T)(LKName As String, LKList As List(Of T)) As List(Of T)
+        Select Case LKName
+            Case NameOf(m_TuitionApplicantViewModel.ActivityRate)
+                ' A rate passes when it is in the same ActivityPlanYear and at least one of its
+                ' three service-type flags equals the applicant's flag. Items that are not
+                ' ILKActivityRateViewModel give Nothing in the comparison and are dropped.
+                Return LKList.Where(Function(x) TryCast(x, ILKActivityRateViewModel)?.ActivityPlanYear = ActivityPlanYear AndAlso
+                                    (TryCast(x, ILKActivityRateViewModel)?.IsSchoolDirectTuitionServiceType = IsSchoolDirectTuitionServiceType OrElse
+                                    TryCast(x, ILKActivityRateViewModel)?.IsHomeDirectTuitionServiceType = IsHomeDirectTuitionServiceType OrElse
+                                   TryCast(x, ILKActivityRateViewModel)?.IsCentreDirectTuitionServiceType = IsCentreDirectTuitionServiceType)).ToList
+            Case NameOf(m_TuitionApplicantViewModel.Remission)
+                If IsCentreDirectTuitionServiceType Then
+                    ' Centre remissions are judged by IsCentreRemission, given whether an invoice
+                    ' already uses a centre remission and the centre remissions for this
+                    ' ActivityID. They must also share the applicant's AcademicYear and Fund.
+                    Return LKList.Where(Function(x) TryCast(x, ILKRemissionViewModel)?.IsCentreRemission(HasInvoiceUsingCentreRemission, LKCentreRemission.Where(Function(y) y.ActivityApplicationID = ActivityID)) = True AndAlso
+                                                    TryCast(x, ILKRemissionViewModel)?.AcademicYear = AcademicYear AndAlso
+                                                    TryCast(x, ILKRemissionViewModel)?.Fund = Fund).ToList
+                ElseIf IsSchoolDirectTuitionServiceType Then
+                    Return LKList.Where(Function(x) TryCast(x, ILKRemissionViewModel)?.IsSchoolRemission = True AndAlso
+                                                    TryCast(x, ILKRemissionViewModel)?.AcademicYear = AcademicYear AndAlso
+                                                    TryCast(x, ILKRemissionViewModel)?.Fund = Fund).ToList
+                ElseIf IsHomeDirectTuitionServiceType Then
+                    Return LKList.Where(Function(x) TryCast(x, ILKRemissionViewModel)?.IsHomeRemission = True AndAlso
+                                                    TryCast(x, ILKRemissionViewModel)?.AcademicYear = AcademicYear AndAlso
+                                                    TryCast(x, ILKRemissionViewModel)?.Fund = Fund).ToList
+                End If
+                ' When no service type matches, the result is Nothing rather than an empty list,
+                ' and the base filter is not consulted.
+                Return Nothing
+            Case NameOf(m_TuitionApplicantViewModel.Subsidy)
+                ' Only school direct tuition has subsidies, so every other service type gets
+                ' Nothing.
+                If IsSchoolDirectTuitionServiceType Then
+                    Return LKList.Where(Function(x) TryCast(x, ILKSubsidyViewModel)?.AcademicYear = AcademicYear AndAlso
+                                                    TryCast(x, ILKSubsidyViewModel)?.Fund = Fund).ToList
+                End If
+                Return Nothing
+            Case Else
+                Return MyBase.FilterLookup(LKName, LKList)
+        End Select
+    End Function
+
+    Public Async Function InitialiseHireCollectionAsync() As Task
+        If HireCollection_ActivityPlanN_Hires_List.Count > 0 Then
+            For Each LKTAViewModel In HireCollection_ActivityPlanN_Hires_List
+                If LKTAViewModel.TransferedFrom() IsNot Nothing Then
+                    'get the transferred from TA record
+                    Dim LKTARecord As LKTuitionApplicantModel = LKTAModels.
+                        FirstOrDefault(Function(x) ObjectState.Deleted <> x.ObjectState AndAlso x.ActivityID = LKTAViewModel.TransferedFrom)
+
+                    'if it doesn't exist we need to locate the information from the API
+                    If LKTARecord Is Nothing AndAlso IsTransferRequest Then
+                        ' The timeout is 1000 * 60 milliseconds, which is 60 seconds.
+                        Const RequestTimeout As Integer = 1000 * 60
+
+                        Dim httpRestClientParameters As New HttpRestClientParameters("RetrieveTuitionApplicants", RequestTimeout)
+                        LKTARecord = httpRestClientParameters.TryPostCallToWCF(Of TuitionApplicantLoadRequest, TuitionApplicantLoadReply)(
+                            New TuitionApplicantLoadRequest(
+                                SchemaCentreDBName,
+                                Nothing, Nothing, Nothing, Nothing, Nothing, Nothing,
+                                LKTAViewModel.TransferedFrom(), Nothing, Hire_ActivityPlan_ActivityPlanGuid)).TuitionApplicantModelList(0)
+                    End If
+
+                    If LKTARecord Is Nothing Then
+                        Trace.WriteLine("Failed to locate the transfer from record. Investigation is required.")
+                        ' Throwing stops the loop, so any later hires in the collection are not
+                        ' loaded.
+                        Throw New ArgumentException("Failed to locate the transfer from record. Investigation Required")
+                    End If
+
+                    Await LoadLKRecordAsync(LKTARecord, LKTAViewModel)
+                End If
+            Next
+        End If
+    End Function
+
+    ''' <summary>
+    ''' Calculate Activity Cost
+    ''' </summary>
+    ''' <returns></returns>
+    ''' <remarks></remarks>
+    Protected Friend Overrides Async Function CalculateValuesAsync() As Task(Of ServerReplyContext)
+
+        ' When ActivityCondition is false, no recalculation happens and success is reported.
+        If ActivityCondition Then
+            Return Await MyBase.CalculateValuesAsync()
+
+        End If
+        Return New ServerReplyContext(ServerReplyMessage.Class_ActionSuccessful)
+    End Function
+
+    Public Async Function LoadPupilDiaryAsync() As Task(Of ServerReplyContext)
+        ' Search and read-only views return Nothing without contacting the server.
+        If IsSearchMode Then Return Nothing
+        If IsReadOnly Then Return Nothing
+        'load the pupil's diary
+
+        Dim httpRestClientParameters = New HttpRestClientParameters("RetrieveTuitionApplicantDiary")
+
+        'using the request to the remote server, increase the client side timeout of 100 seconds - set the clientside timeout to 5 minutes to fetch the diary from a server that may be in the freezer.
+        'retrieve the tuitionapplicant from the server, avoid the client side timeout of 100 seconds
+
+        'populate the request
+        Dim RetrieveTuitionApplicantDiary As New TuitionApplicantDiaryLoadRequest(SchemaCentreDBName, ApplicationID)
+        Await TuitionApplicantModel.CreateDiaryAsync(httpRestClientParameters.TryPostCallToWCF(RetrieveTuitionApplicantDiary).PupilDiaryModelList)
+
+        ' The work days are copied only when the loaded list is non-empty. An empty load keeps the
+        ' existing Diary_ActivityPlanN_WorkDays_List.
+        If TuitionApplicantModel.Diary_WorkDaysList.Count > 0 Then
+            TuitionApplicantModel.Diary_ActivityPlanN_WorkDays_List.Clear()
+            For Each WorkDay In TuitionApplicantModel.Diary_WorkDaysList
+                TuitionApplicantModel.Diary_ActivityPlanN_WorkDays_List.Add(WorkDay)
+            Next
+        End If
+
+
+        Return New ServerReplyContext(ServerReplyMessage.Class_ActionSuccessful)
+    End Function
+
 End Class

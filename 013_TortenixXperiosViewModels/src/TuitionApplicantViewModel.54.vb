@@ -148,6 +148,53 @@ Partial Public Class TuitionApplicantViewModel
         Me.LookupPopulated("VenueContactID_ContactLK")
     End Function
 
+    ''' <summary>
+    ''' The key of the booker lookup (Booker_BookerLK): the booker, Nothing when there is none.
+    ''' </summary>
+    Public ReadOnly Property Booker_BookerLKID As Guid?
+        Get
+            Return Me.Booker
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The key of the venue contact lookup (VenueContactID_ContactLK): the venue contact, Nothing
+    ''' when none is set (an empty ID).
+    ''' </summary>
+    Public ReadOnly Property VenueContactIDLKID As Guid?
+        Get
+            If Me.VenueContactID = Guid.Empty Then Return Nothing
+            Return Me.VenueContactID
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Loads the lookup named LookupName for the key given (read by the caller before it waits):
+    ''' nothing to load when the key is Nothing.
+    ''' </summary>
+    Private Async Function LKLoadAsync(LookupName As String, LookupKey As Guid?) As Task
+        If Not LookupKey.HasValue Then Return
+        Await EnsureLookupViewModelIsLoadedAsync(LookupName)
+    End Function
+
+    ''' <summary>
+    ''' Loads the card's lookup of that name through its reader above, which reads it for the
+    ''' lookup's key as it stands and keeps a lookup already loaded for that key (the booker and
+    ''' venue lookups with a key, as LKLoadAsync calls them; the earlier application only when
+    ''' there is one).
+    ''' </summary>
+    Private Function EnsureLookupViewModelIsLoadedAsync(LookupName As String) As Task
+        Select Case LookupName
+            Case NameOf(ProgressedFrom_TuitionApplicantLK)
+                If Me.ProgressedFrom.HasValue Then Return GetProgressedFrom_TuitionApplicantLKAsync()
+            Case NameOf(Booker_BookerLK)
+                Return GetBooker_BookerLKAsync()
+            Case NameOf(VenueContactID_ContactLK)
+                Return GetVenueContactID_ContactLKAsync()
+        End Select
+        Return Task.CompletedTask
+    End Function
+
 
     Friend Overrides Async Function ValidateAsync() As Task(Of ServerReplyContext)
 

@@ -67,4 +67,25 @@ Partial Public Class TuitionApplicantViewModel
         Return retSRC
     End Function
 
+    ''' <summary>
+    ''' Shadows rather than Overrides, so a call made through a base-class reference runs the
+    ''' base version, not this one.
+    ''' </summary>
+    Public Shadows Async Function LoadLookupsAsync() As Task
+        Await HireViewModelCollection.LoadLookupsAsync()
+        Await HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.AcademicYear)
+        Await HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.AcademicYearTerm)
+        Await HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.ActivityRate)
+        Await HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.ServiceType)
+        Await HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.ResourceGroup)
+        Await HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.Remission)
+        Await HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.Subsidy)
+        Await HireViewModelCollection.LoadListLookupsAsync(VMPupilActivityListLookupEnum.Bursary)
+
+        ' Set after the hire lookups have loaded, so the hire list is linked to this
+        ' collection's parent only once its lists are filled.
+        HireViewModelCollection.ParentPupilActivityViewModelCollection = ParentCollection
+
+        RaisePropertyChanged("HireViewModel")
+
 End Class

@@ -32,7 +32,8 @@ Partial Public Class TuitionApplicantViewModel
 
         If RemissionEvidenceViewModelCollection Is Nothing Then
             ' Details not loaded
-            RemissionEvidenceViewModelCollection = New RemissionEvidenceViewModelCollection(RootViewModel, Me, True)
+            RemissionEvidenceViewModelCollection = New RemissionEvidenceViewModelCollection
+            RemissionEvidenceViewModelCollection.InitialiseViewModel()
             Dim pSRC As ServerModelListReplyContext(Of RemissionEvidenceModel) = Await RemissionEvidenceViewModelCollection.GetItemsByTuitionApplicantAsync(TuitionApplicant)
             retSRC = pSRC
             If retSRC.Success Then

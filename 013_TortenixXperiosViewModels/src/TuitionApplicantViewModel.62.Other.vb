@@ -87,4 +87,8 @@ Public Partial Class TuitionApplicantViewModel
     End Function
 
 
+    Public Overrides Async Function LoadSchoolDetailsAsync() As Task
+        Await MyBase.LoadSchoolDetailsAsync()
+    End Function
+
 End Class

@@ -118,5 +118,30 @@ Partial Public Class TuitionApplicant_RediarisePupilViewModel
   End Property
   
   
+  ''' <summary> Create A Cut Down TuitionApplicant_RediarisePupil-ViewModel Object With The Specified SubModel And Dependancies. </summary>
+  ''' <remarks> Designer Generated Function Should Not Be Edited Directly Or An Infinite Loop Will Occur. </remarks>
+  Public Sub New(ParentCollection As TuitionApplicant_RediarisePupilViewModelCollection, Attach As Boolean)
+    MyBase.New()
+    
+    'Only attach to the parent collection outside design mode
+    If Not Bootstrapper.IsDesignMode Then
+      ' In design mode this is skipped and Attach is ignored. ParentCollection then stays
+      ' Nothing, and both parent getters return Nothing through the ?. operator.
+      Me.ParentListCollection = ParentCollection
+      Me.Attached = Attach
+      
+      If Attach Then
+        ' An attached item adds itself to VmList, so callers must not add it again.
+        Me.ParentCollection.VmList.Add(Me)
+        
+      End If
+    End If
+    ItemTypeDsc = "TuitionApplicant_RediarisePupils"
+    
+    InitialiseViewModel()
+    
+    DefineMenuToolBar()
+    
+  End Sub
   
 End Class

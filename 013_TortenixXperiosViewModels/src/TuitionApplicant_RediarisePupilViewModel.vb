@@ -121,28 +121,6 @@ Public Partial Class TuitionApplicant_RediarisePupilViewModel
 
 #Region " Constructor "
 
-    ''' <summary>
-    ''' Creates a new instance of the class using the viewmodel's parent collection (all necessary parent viewmodels are derived this way). All new viewmodels should sink to the parent's collection
-    ''' </summary>
-    ''' <param name="ParentCollection">The parent collection of this item viewmodel</param>
-    ''' <param name="Attach">Indicates if the viewmodel should add itself to the parent collection</param>
-    ''' <remarks>
-    ''' This constructor does not perform any database actions, therefore no exceptions should be thrown.
-    ''' </remarks>
-    Public Sub New(ByVal ParentCollection As TuitionApplicant_RediarisePupilViewModelCollection, ByVal Attach As Boolean)
-        ' Design mode skips setting the parent and attaching, regardless of Attach.
-        If Not Bootstrapper.IsDesignMode Then
-            'VmListParent passed, set the base list parent.
-            MyBase.ParentListCollection = ParentCollection
-            'Indicate the attachment status of this viewmodel
-            Me.Attached = Attach
-            'If attaching then add the new viewmodel to the parent collection
-            If Attach Then Me.ParentCollection.VmList.Add(Me)
-        End If
-        Me.ItemTypeDsc = "TuitionApplicant_RediarisePupils"
-        InitialiseViewModel()
-        DefineMenuToolBar()
-    End Sub
 
 #End Region
 

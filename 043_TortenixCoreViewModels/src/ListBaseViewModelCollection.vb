@@ -603,6 +603,19 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
         End If
     End Sub
 
+    ''' <summary>
+    ''' Marks the current row deleted, as DeleteCurrent does. KeepCurrent leaves it the current row,
+    ''' for the caller to take it out of the list itself (ReportDisciplineViewModel's deselection);
+    ''' otherwise the list is refreshed and its first row becomes current. False when there is no
+    ''' current row.
+    ''' </summary>
+    Public Function RemoveCurrentRecord(KeepCurrent As Boolean) As Boolean
+        If CurrentListViewModel Is Nothing Then Return False
+        CurrentListViewModel.ItemModelBase.MarkAllAsDeleted()
+        If Not KeepCurrent Then RefreshCollectionList(DataEnums.SetCurrentRecordEnum.First)
+        Return True
+    End Function
+
     Public Overridable Sub DeleteAll()
 
         For Each itm In VmList
