@@ -255,6 +255,27 @@ Public Class StudyItemProxy
         Return Await New StudyItemProxy(UseMasterDatabase).DeleteStudyItemToSyncAsync(RecordInSync, StudyItem)
     End Function
 
+    ''' <summary>
+    ''' The list forms of the above on the master or local table as UseMasterDatabase says
+    ''' (049 StudyItemViewModelCollection.UpdateListAsync): the items' sync records written, their
+    ''' keys deleted, the items saved on the server and one item's lookup read.
+    ''' </summary>
+    Public Async Function UpdateStudyItemListToSyncAsync(RecordInSync As Boolean, StudyItemModels As IEnumerable(Of StudyItemModel), UseMasterDatabase As Boolean) As Task(Of ServerReplyContext)
+        Return Await New StudyItemProxy(UseMasterDatabase).UpdateStudyItemListToSyncAsync(RecordInSync, StudyItemModels.ToList)
+    End Function
+
+    Public Async Function DeleteStudyItemListToSyncAsync(RecordInSync As Boolean, StudyItems As List(Of Guid), UseMasterDatabase As Boolean) As Task(Of ServerReplyContext)
+        Return Await New StudyItemProxy(UseMasterDatabase).DeleteStudyItemListToSyncAsync(RecordInSync, StudyItems)
+    End Function
+
+    Public Async Function UpdateStudyItemListAsync(StudyItemModels As List(Of StudyItemModel), UseMasterDatabase As Boolean) As Task(Of ServerReplyContext)
+        Return Await New StudyItemProxy(UseMasterDatabase).UpdateStudyItemModelListAsync(StudyItemModels)
+    End Function
+
+    Public Async Function StudyItemLookupItemAsync(StudyItem As Guid, UseMasterDatabase As Boolean) As Task(Of ServerLKModelReplyContext(Of LKStudyItemModel))
+        Return Await New StudyItemProxy(UseMasterDatabase).StudyItemLookupItemAsync(StudyItem)
+    End Function
+
     Public Async Function DeleteStudyItemToSyncAsync(RecordInSync As Boolean, StudyItem As Guid) As Task(Of ServerReplyContext)
         Dim Ret As New ServerReplyContext
         Dim TableName As String = "tblStudyItem"

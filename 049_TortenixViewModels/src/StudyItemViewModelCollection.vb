@@ -329,26 +329,34 @@ Public Class StudyItemViewModelCollection
         Dim dp As New StudyItemProxy
 
         'Add, Update and Delete the items of this list
-        Dim EditList As New List(Of StudyItemModel)
+        Dim EditList As New List(Of syncStudyItemModel)
         Dim DeleteList As New List(Of Guid)
         For Each StudyItemVM In vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
             ' An item whose lookup has ModifyProperties set goes to the edit list even if it is
             ' also marked deleted, so it never reaches the delete list.
             If StudyItemVM.LKStudyItemViewModel IsNot Nothing AndAlso StudyItemVM.LKStudyItemViewModel.ModifyProperties Then
-                ' The study item proxy keeps whole models in the sync store.
-                EditList.Add(StudyItemVM.ItemModel)
+                Dim vm As New Tortenix.Models.syncStudyItemModel
+                With vm
+                    .StudyItem = StudyItemVM.StudyItem
+                    .StudyItemDsc = StudyItemVM.StudyItemDsc
+                    .Study = StudyItemVM.Study
+                    .Cost = StudyItemVM.Cost
+                    .StudyItemType = StudyItemVM.StudyItemType
+                    .LedgerCode = StudyItemVM.LedgerCode
+                End With
+                EditList.Add(vm)
             ElseIf StudyItemVM.ItemModelBase.IsDeleted Then
                 DeleteList.Add(StudyItemVM.StudyItem)
             End If
         Next
         If EditList.Count > 0 Then
-            ServerReply = Await dp.UpdateStudyItemListToSyncAsync(True, EditList)
+            ServerReply = Await dp.UpdateStudyItemListToSyncAsync(True, EditList, False)
             If Not ServerReply.Success Then
                 Return ServerReply 'Failure
             End If
         End If
         If DeleteList.Count > 0 Then
-            ServerReply = Await dp.DeleteStudyItemListToSyncAsync(True, DeleteList)
+            ServerReply = Await dp.DeleteStudyItemListToSyncAsync(True, DeleteList, False)
             If Not ServerReply.Success Then
                 Return ServerReply 'Failure
             End If
@@ -357,11 +365,11 @@ Public Class StudyItemViewModelCollection
         ' This includes deleted items as well as added and modified ones.
         Dim ItemList As List(Of StudyItemModel) = (From i In vmList Where i.ItemModelBase IsNot Nothing AndAlso i.ItemModelBase.IsAddedOrModifiedOrDeleted Select i.ItemModel).ToList
         If ItemList.Count > 0 Then
-            ServerReply = Await dp.UpdateStudyItemModelListAsync(ItemList)
+            ServerReply = Await dp.UpdateStudyItemListAsync(ItemList, False)
             If ServerReply.Success Then
                 'Update each LKViewModels Models
                 For Each vm In vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModified)
-                    Dim StudyItemLkModelReply = Await dp.StudyItemLookupItemAsync(vm.StudyItem)
+                    Dim StudyItemLkModelReply = Await dp.StudyItemLookupItemAsync(vm.StudyItem, False)
                     If StudyItemLkModelReply.Success AndAlso vm.LKStudyItemViewModel IsNot Nothing Then
                         vm.LKStudyItemViewModel.LKStudyItemModel = StudyItemLkModelReply.Model
                     End If
