@@ -604,14 +604,16 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
     End Sub
 
     ''' <summary>
-    ''' Marks the current row deleted, as DeleteCurrent does. KeepCurrent leaves it the current row,
-    ''' for the caller to take it out of the list itself (ReportDisciplineViewModel's deselection);
-    ''' otherwise the list is refreshed and its first row becomes current. False when there is no
-    ''' current row.
+    ''' Marks the current row deleted, as DeleteCurrent does: the row last made current, also while
+    ''' CurrentListViewModel's setter is still waiting to apply it (ReportDisciplineViewModel makes a
+    ''' row current and removes it at once). KeepCurrent leaves it the current row, for the caller
+    ''' to take it out of the list itself; otherwise the list is refreshed and its first row becomes
+    ''' current. False when there is no current row.
     ''' </summary>
     Public Function RemoveCurrentRecord(KeepCurrent As Boolean) As Boolean
-        If CurrentListViewModel Is Nothing Then Return False
-        CurrentListViewModel.ItemModelBase.MarkAllAsDeleted()
+        Dim Current As T = If(TryCast(_latestCurrentListViewModel, T), CurrentListViewModel)
+        If Current Is Nothing Then Return False
+        Current.ItemModelBase.MarkAllAsDeleted()
         If Not KeepCurrent Then RefreshCollectionList(DataEnums.SetCurrentRecordEnum.First)
         Return True
     End Function
