@@ -647,6 +647,12 @@ Partial Public Class ReportDesigner
 #End Region
 
 #Region "PeekMessage Support"
+    ' user32's PeekMessage, which the loop below calls with the Win32 MSG structure (ReportDesigner.7),
+    ' declared as the part declares its other user32 call (PropertyColorEditorService).
+    <DllImport("User32")>
+    Private Shared Function PeekMessage(ByRef lpMsg As MSG, hWnd As HandleRef, wMsgFilterMin As Integer, wMsgFilterMax As Integer, wRemoveMsg As Integer) As Boolean
+    End Function
+
     Private Sub RemovePendingMessages(ByVal msgMin As Integer, ByVal msgMax As Integer)
         ' Reading Handle on a disposed control throws, so the check must come first.
         If Me.IsDisposed Then
@@ -656,9 +662,11 @@ Partial Public Class ReportDesigner
         Dim pendingMsg As New MSG
         ' Reading Handle creates the window handle if it does not exist yet.
         Dim hwnd As IntPtr = Me.Handle
-        ' The pending messages are handled here, before the design goes on (user32's PeekMessage,
-        ' which would drop them unhandled, can't be had); the characters go to the hidden focus box.
-        System.Windows.Forms.Application.DoEvents()
+        ' The &H1 flag is PM_REMOVE, so each call takes one message in the range msgMin to msgMax
+        ' off this window's queue. The loop ends when none remain.
+        While PeekMessage(pendingMsg, New HandleRef(Me, hwnd), msgMin, msgMax, &H1)
+            ' Discard each pending message in the range.
+        End While
     End Sub
 #End Region
 
