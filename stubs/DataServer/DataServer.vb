@@ -250,6 +250,8 @@ Partial Public Class DataServer
             If CLng(Cmd.ExecuteScalar()) = 0 Then
                 Using Tx = Db.BeginTransaction()
                     For Each Statement In Table.CreateSQL
+                        ' A script's views are the server's own (vw_Pupil's in its dialect: "top 1"); the tables are read here.
+                        If Regex.IsMatch(Statement, "^\s*(--[^\n]*\n\s*)*CREATE\s+VIEW", RegexOptions.IgnoreCase) Then Continue For
                         Execute(Db, Statement, Tx)
                     Next
                     Tx.Commit()
