@@ -67,7 +67,8 @@ Partial Public Class DLInvoiceViewModel
         End Get
     End Property
     ''' <summary>
-    ''' Only receipts, adjustments, refunds and types 125 and 810 with status P or A count.
+    ''' Only the receipts, adjustments, refunds and types 125 and 810 allocated to this invoice
+    ''' (their InvoiceTransID is its TransID) with status P or A count.
     ''' Receipts add whether pending or authorised. Adjustments and refunds subtract only once
     ''' authorised. Types 125 and 810 subtract at either status. Example: receipt 100 (P),
     ''' adjustment 20 (A) and refund 30 (P) give 100 - 20 = 80.
@@ -76,7 +77,7 @@ Partial Public Class DLInvoiceViewModel
         Get
             If AssociatedTransactionsLoaded = True Then
                 Dim associatedpaymentstotal As Decimal = 0.00
-                For Each rt In ContactLedgerViewModelCollection.VmList.Where(Function(x) x.Status = "P" Or x.Status = "A").ToList
+                For Each rt In ContactLedgerViewModelCollection.VmList.Where(Function(x) x.InvoiceTransID = TransID AndAlso (x.Status = "P" Or x.Status = "A")).ToList
                     Select Case rt.TransType
                         Case DLReceiptViewModel.DLTransType
                             associatedpaymentstotal += rt.TransValue

@@ -286,6 +286,7 @@ Public Class DisplayContainerViewModel
         End If
         Dim NewRcViewModel As IRecordCardBaseViewModel = MenuItem.CreateViewModelInstance
         NewRcViewModel.SetDisplayContainerViewModel(Me)
+        NewRcViewModel.SetRootViewModel(NewRcViewModel)
         FlyinPanel = Nothing
         FlyinPanelShow = False
         ' The session is restarted under the same MenuItemKey, so the new record card starts a
@@ -300,6 +301,8 @@ Public Class DisplayContainerViewModel
         If LKViewModelCollection?.CurrentLKModel IsNot Nothing OrElse MenuItem.ItemType <> MenuCommandType.SingleRecordCard Then
             ' We need to load the control at this point
             Dim Response As ServerReplyContext = Await NewRcViewModel.LoadSelectedRecordCardAsync
+            ' The card's parts (its tabs' collections and view models) are set up over the record read.
+            If Response.Success Then Await NewRcViewModel.InitialiseDataloadAsync()
             CType(MainDisplayPanel.View, IDisplayPanelChild).SetDataContext(NewRcViewModel)
             NewRcViewModel.ToolbarCoordinator.RefreshToolbarInline()
             ' The RC_Container is driven from the value returned from this property so we need to refresh the property so that the

@@ -444,13 +444,18 @@ Partial Public MustInherit Class UpdateableViewModel
       Return m_SelectedTabIndex
     End Get
     Set(value As Integer)
-      ' Negative indexes and repeats are ignored, so TabIndexChanged runs only for a new
-      ' non-negative index.
+      ' Negative indexes and repeats are ignored, so TabIndexChanged and TabIndexChangedAsync
+      ' run only for a new non-negative index. TabIndexChangedAsync runs on a thread-pool
+      ' thread and is not awaited: overrides must not assume the UI thread, and the setter
+      ' returns before they finish.
       If (value >= 0) AndAlso (value <> m_SelectedTabIndex) Then
         m_SelectedTabIndex = value
         RaisePropertyChanged(NameOf(SelectedTabIndex))
         RaisePropertyChanged("TabIconColour")
         TabIndexChanged(value)
+        Task.Run(Async Function()
+                   Await Me.TabIndexChangedAsync(value).ConfigureAwait(False)
+                 End Function)
       End If
     End Set
   End Property

@@ -205,10 +205,7 @@ Public Class LedgerAndSLATests
 
         ' The card's ledger tab lists the debtor's postings; the receipt is chosen and ReAllocate pressed.
         Dim Card = Await OpenContactCardAsync(Debtor)
-        Card.SelectedTabIndex = ContactLedgerViewModelCollection.TabsEnum.TabPosts
-        Await Card.TabIndexChangedAsync(ContactLedgerViewModelCollection.TabsEnum.TabPosts)
-        Card.DebtorViewModel.SelectedTabIndex = DebtorViewModel.TabIndexEnum.TabLedger
-        Await Card.DebtorViewModel.TabIndexChangedAsync(DebtorViewModel.TabIndexEnum.TabLedger)
+        Await TabChoice.ChooseDebtorTabAsync(Card, DebtorViewModel.TabIndexEnum.TabLedger, Function() String.Join(" | ", Platform.Errors))
         Dim Ledger = Card.ContactLedgerViewModelCollection
         Await Ledger.SetCurrentListItemAsync(Ledger.VmList.Single(Function(x) x.TransID = Paid.TransID))
         ' The card's lookups of tables this database holds no rows of (the cache has no such table)
@@ -264,10 +261,7 @@ Public Class LedgerAndSLATests
 
         ' The card's payment schedule tab: the plan chosen (its lines load), then the invoice, and TermlySchedule pressed.
         Dim Card = Await OpenContactCardAsync(Debtor)
-        Card.SelectedTabIndex = ContactLedgerViewModelCollection.TabsEnum.TabPosts
-        Await Card.TabIndexChangedAsync(ContactLedgerViewModelCollection.TabsEnum.TabPosts)
-        Card.DebtorViewModel.SelectedTabIndex = DebtorViewModel.TabIndexEnum.TabPaymentSchedule
-        Await Card.DebtorViewModel.TabIndexChangedAsync(DebtorViewModel.TabIndexEnum.TabPaymentSchedule)
+        Await TabChoice.ChooseDebtorTabAsync(Card, DebtorViewModel.TabIndexEnum.TabPaymentSchedule, Function() String.Join(" | ", Platform.Errors))
         Dim Ledger = Card.ContactLedgerViewModelCollection
         Dim Schedules = Ledger.PaymentScheduleViewModelCollection
         Await Schedules.SetCurrentListItemAsync(Schedules.VmList.Single(Function(x) x.PaymentSchedule = Plan.PaymentSchedule))

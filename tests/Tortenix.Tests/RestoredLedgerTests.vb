@@ -41,10 +41,7 @@ Partial Public Class LedgerAndSLATests
         Await SyncOnceAsync()
 
         Dim Card = Await OpenContactCardAsync(Debtor)
-        Card.SelectedTabIndex = ContactLedgerViewModelCollection.TabsEnum.TabPosts
-        Await Card.TabIndexChangedAsync(ContactLedgerViewModelCollection.TabsEnum.TabPosts)
-        Card.DebtorViewModel.SelectedTabIndex = TabIndex
-        Await Card.DebtorViewModel.TabIndexChangedAsync(TabIndex)
+        Await TabChoice.ChooseDebtorTabAsync(Card, TabIndex, Function() String.Join(" | ", Platform.Errors))
         Dim Ledger = Card.ContactLedgerViewModelCollection
         If WithPlan Then
             Dim Schedules = Ledger.PaymentScheduleViewModelCollection

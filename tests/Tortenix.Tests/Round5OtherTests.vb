@@ -36,10 +36,7 @@ Partial Public Class LedgerAndSLATests
         Await SyncOnceAsync()
 
         Dim Card = Await OpenContactCardAsync(Debtor)
-        Card.SelectedTabIndex = ContactLedgerViewModelCollection.TabsEnum.TabPosts
-        Await Card.TabIndexChangedAsync(ContactLedgerViewModelCollection.TabsEnum.TabPosts)
-        Card.DebtorViewModel.SelectedTabIndex = DebtorViewModel.TabIndexEnum.TabLedger
-        Await Card.DebtorViewModel.TabIndexChangedAsync(DebtorViewModel.TabIndexEnum.TabLedger)
+        Await TabChoice.ChooseDebtorTabAsync(Card, DebtorViewModel.TabIndexEnum.TabLedger, Function() String.Join(" | ", Platform.Errors))
         Dim Ledger = Card.ContactLedgerViewModelCollection
         Dim Invoice = CType(Ledger.InvoiceList.Single(Function(x) x.TransID = Fees.TransID), DLInvoiceViewModel)
 

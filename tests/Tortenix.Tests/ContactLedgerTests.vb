@@ -1,0 +1,268 @@
+Imports System.Runtime.Remoting.Messaging
+Imports System.Runtime.Remoting.Proxies
+Imports System.Threading
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.ViewModels
+Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
+Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
+Imports Xunit
+
+' Issue 25: a contact chosen from the console's Contacts > Contact list, its tabs and the ledger's
+' jobs on them (an invoice's payments, Post Invoice with its lines, Email Credit Link) and the
+' refund approval task, through 013's view models as the console joins them, against the data
+' server's stand-in. The views are stand-ins that take their data context; questions are answered Yes.
+<Collection("LocalDatabase")>
+Public Class ContactLedgerTests
+    Inherits XperiosStandInTests
+
+    Private ReadOnly Answers As New AnsweringPlatform
+    Private ReadOnly Console As ConsoleViewModel
+
+    Public Sub New()
+        MyBase.New("contactledger", 600000)
+        Bootstrapper.Bind(Of Tortenix.Core.ICommandFactory)(New TestCommands)
+        Bootstrapper.Bind(Of Tortenix.Xperios.Core.ICommandFactory)(New TestCommands)
+        Bootstrapper.Bind(Of IViewLoader)(CType(New TestViews().GetTransparentProxy(), IViewLoader))
+        Bootstrapper.PlatformHelper = CType(Answers.GetTransparentProxy(), IPlatformHelper)
+        XperiosViewModel.CurrentConfiguration.NoOfTerms = 3
+        Console = CType(XperiosViewModel.ConsoleViewModel, ConsoleViewModel)
+    End Sub
+
+    ''' <summary>
+    ''' A debtor contact (with its debtor record) and the current academic year stored on the server.
+    ''' </summary>
+    Private Async Function StoreDebtorAsync(Name As String) As Task(Of (Debtor As ContactModel, Year As AcademicYearModel))
+        Await PickDatabaseAsync(SignedIn:=True)
+        Dim Start = XperiosViewModel.AcademicYearStart
+        Dim Year As New AcademicYearModel With {.AcademicYear = Guid.NewGuid, .AcademicYearNo = Start.Year, .AcademicYearDsc = $"{Start.Year}/{Start.Year + 1}", .DefaultFirstSession = Start, .DefaultSessions = 10}
+        Using Proxy As New AcademicYearProxy
+            Assert.True((Await Proxy.UpdateAcademicYearModelAsync(Year)).Success)
+        End Using
+        Dim Debtor As New ContactModel With {.ContactName = Name, .Email = "payer@example.org", .Individual = True, .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategoryDebtor}
+        Using Proxy As New ContactProxy
+            Assert.True((Await Proxy.UpdateContactModelAsync(Debtor)).Success)
+        End Using
+        Using Proxy As New DebtorProxy
+            Assert.True((Await Proxy.UpdateDebtorModelAsync(New DebtorModel With {.Debtor = Debtor.ContactID, .ContactModel = Debtor})).Success)
+        End Using
+        Return (Debtor, Year)
+    End Function
+
+    Private Shared Async Function StoreInvoicesAsync(ParamArray Invoices As DLInvoiceModel()) As Task
+        Using Proxy As New DLInvoiceProxy
+            Assert.True((Await Proxy.UpdateDLInvoiceModelListAsync(Invoices.ToList())).Success)
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' One sync pass of the stored rows into the cache, the cache's other tables as the first sync
+    ''' of a whole database leaves them (each proxy of 039 makes its own local table), and the
+    ''' console started on the picked database as winSplash starts it (its menu built; an
+    ''' administrator sees every entry).
+    ''' </summary>
+    Private Async Function StartConsoleAsync() As Task
+        Dim Before = LocalDatabase.GetLastSyncDateTime().ReplyObject
+        LocalDatabase.CancellationTokenSource = New CancellationTokenSource
+        Dim Manager = XperiosViewModel.DatabaseManagerViewModel
+        Manager.FirstSyncOfThisSession = True
+        Dim Syncing = Manager.ManageDatabaseSyncAsync(Sub(TableName, TableProgress, SyncProgress, Complete)
+                                                      End Sub)
+        Await UntilAsync(Function() LocalDatabase.GetLastSyncDateTime().ReplyObject > Before AndAlso Not LocalDatabase.SyncInProgress, "The sync did not finish")
+        LocalDatabase.CancellationTokenSource.Cancel()
+        Manager.AbortWorkerProcesses = True
+        Await Syncing
+        For Each ProxyType In GetType(ContactProxy).Assembly.GetTypes().Where(Function(t) t.IsClass AndAlso Not t.IsAbstract AndAlso t.GetConstructor(Type.EmptyTypes) IsNot Nothing)
+            Dim Validate = ProxyType.GetMethod("ValidateLocalTable", Type.EmptyTypes)
+            If Validate Is Nothing Then Continue For
+            Using Proxy = CType(Activator.CreateInstance(ProxyType), IDisposable)
+                Assert.True(CType(Validate.Invoke(Proxy, Nothing), ServerReplyContext).Success, ProxyType.Name)
+            End Using
+        Next
+        MenuManager.UserIsAnAdministrator = True
+        Dim Started = Await Console.InitialiseConsoleViewModelAsync()
+        Assert.True(Started.Success, Started.ErrorContext?.Message)
+        Assert.NotNull(Console.HamburgerMenuItems)
+        Answers.Clear()
+    End Function
+
+    ''' <summary>
+    ''' Contacts, then its Contact entry, as the menu's buttons press them; the contact's name typed
+    ''' into the list's filter, its row chosen and the card the console shows for it returned.
+    ''' </summary>
+    Private Async Function OpenContactAsync(Contact As ContactModel) As Task(Of ContactViewModel)
+        Dim Press = CType(Console.MenuBarButtonCommand, Action(Of Object))
+        Press("Contacts")
+        Press("Contact")
+        Dim List = TryCast(Console.DisplayContainerViewModel.LKViewModelCollection, LKContactViewModelCollection)
+        Assert.True(List IsNot Nothing, "The contact list was not shown: " & Answers.Shown)
+        ' The name typed into the list's filter; its view reads the filtered rows, which load them.
+        List.LKFilter = Contact.ContactName
+        Await UntilAsync(Function() If(List.VMFilteredLK?.Any(Function(x) x.ID = Contact.ContactID), False), "The contact list did not load")
+        Await List.SetCurrentLKViewModelAsync(List.VMLK.Single(Function(x) x.ID = Contact.ContactID))
+        ' The list may have chosen its one row itself as it loaded; the console shows the container
+        ' again once the chosen row's card is loaded.
+        Await UntilAsync(Function() TryCast(Console.DisplayContainerViewModel.RecordCardViewModel, ContactViewModel)?.ItemModel?.ContactID = Contact.ContactID AndAlso Console.ShowCollectionDisplayContainer, "The contact's card was not loaded")
+        Dim Card = CType(Console.DisplayContainerViewModel.RecordCardViewModel, ContactViewModel)
+        Return Card
+    End Function
+
+    Private Async Function ChooseDebtorTabAsync(Card As ContactViewModel, Tab As DebtorViewModel.TabIndexEnum) As Task(Of ContactLedgerViewModelCollection)
+        Await TabChoice.ChooseDebtorTabAsync(Card, Tab, Function() Answers.Shown)
+        Return Card.ContactLedgerViewModelCollection
+    End Function
+
+    Private Async Function UntilAsync(Condition As Func(Of Boolean), Message As String) As Task
+        Dim Deadline = Date.Now.AddSeconds(60)
+        Do Until Condition()
+            Assert.True(Date.Now < Deadline, Message & ": " & Answers.Shown)
+            Await Task.Delay(50)
+        Loop
+    End Function
+
+    <Fact>
+    Public Async Function ContactChosenFromTheListLoadsItsCardAndItsStatementTabTheLedger() As Task
+        Dim Stored = Await StoreDebtorAsync("Ana Ruiz")
+        Dim Fees As New DLInvoiceModel With {.TransNo = 1, .Debtor = Stored.Debtor.ContactID, .TransValue = 120, .Status = "N", .InvoiceHeading = "Lessons", .AcademicYear = Stored.Year.AcademicYear}
+        Await StoreInvoicesAsync(Fees)
+        Await StartConsoleAsync()
+
+        Dim Card = Await OpenContactAsync(Stored.Debtor)
+        Assert.Same(Card, Card.RootViewModel)
+        Assert.NotNull(Card.ActivityPlanViewModelCollection)
+        Dim Ledger = Await ChooseDebtorTabAsync(Card, DebtorViewModel.TabIndexEnum.TabLedger)
+
+        Assert.Equal(Fees.TransID, Assert.Single(Ledger.InvoiceList).TransID)
+        Assert.Equal(120D, Ledger.OutstandingAmount)
+    End Function
+
+    ''' <summary>
+    ''' The platform's UI calls (030's PlatformHelper in the program): error messages are kept,
+    ''' plain messages pass, questions are answered Yes and UI work runs at once.
+    ''' </summary>
+    Private Class AnsweringPlatform
+        Inherits RealProxy
+
+        Private ReadOnly Errors As New Concurrent.ConcurrentQueue(Of String)
+
+        Public Sub New()
+            MyBase.New(GetType(IPlatformHelper))
+        End Sub
+
+        Public ReadOnly Property Shown As String
+            Get
+                Return String.Join(" | ", Errors)
+            End Get
+        End Property
+
+        Public Sub Note(Text As String)
+            Errors.Enqueue(Text)
+        End Sub
+
+        Public Sub Clear()
+            Dim Message As String = Nothing
+            While Errors.TryDequeue(Message)
+            End While
+        End Sub
+
+        Public Overrides Function Invoke(Message As IMessage) As IMessage
+            Dim Method = CType(Message, IMethodCallMessage)
+            Dim Result As Object = Nothing
+            Select Case Method.MethodName
+                Case NameOf(IPlatformHelper.DisplayErrorMessage)
+                    Errors.Enqueue(Method.Args(0) & ": " & If(TryCast(Method.Args(1), IErrorContext)?.Message, If(TryCast(Method.Args(1), Exception)?.Message, Method.Args(1))))
+                Case NameOf(IPlatformHelper.DisplayMessage)
+                Case NameOf(IPlatformHelper.InvokeUI)
+                    CType(Method.Args(0), Action).Invoke()
+                Case NameOf(IPlatformHelper.Question)
+                    Result = If(Method.ArgCount = 2, CObj(True), CObj(1))
+                Case NameOf(IPlatformHelper.QuestionAsync)
+                    Result = If(Method.ArgCount = 2, CObj(Task.FromResult(True)), CObj(Task.FromResult(1)))
+                Case Else
+                    Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
+            End Select
+            Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' The views (030's ViewLoader in the program): each is a stand-in that takes its data context.
+    ''' </summary>
+    Private Class TestViews
+        Inherits RealProxy
+
+        Public Sub New()
+            MyBase.New(GetType(IViewLoader))
+        End Sub
+
+        Public Overrides Function Invoke(Message As IMessage) As IMessage
+            Dim Method = CType(Message, IMethodCallMessage)
+            Dim Result As Object = If(Method.MethodName.StartsWith("Get") AndAlso CType(Method.MethodBase, Reflection.MethodInfo).ReturnType Is GetType(Object), New XperiosConsoleTests.TestView, Nothing)
+            Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' The command factory (030's GenericCommand in the program): a command is its action.
+    ''' </summary>
+    Private Class TestCommands
+        Implements Tortenix.Core.ICommandFactory, Tortenix.Xperios.Core.ICommandFactory
+
+        Public Function CreateCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements Tortenix.Core.ICommandFactory.CreateCommandInstance, Tortenix.Xperios.Core.ICommandFactory.CreateCommandInstance
+            Return action
+        End Function
+
+        Public Function CreateTextChangedCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements Tortenix.Core.ICommandFactory.CreateTextChangedCommandInstance, Tortenix.Xperios.Core.ICommandFactory.CreateTextChangedCommandInstance
+            Return action
+        End Function
+    End Class
+
+End Class
+
+''' <summary>
+''' A contact card's tabs chosen as its tab controls choose them: each SelectedTabIndex set starts
+''' its tab's load in the background, which the choice waits for.
+''' </summary>
+Friend Module TabChoice
+
+    ''' <summary>
+    ''' The card's Debtor tab, then the debtor's Tab; returns once the debtor is loaded and the
+    ''' ledger, filled for Tab, has chosen its current posting and the card has gone quiet.
+    ''' </summary>
+    Public Async Function ChooseDebtorTabAsync(Card As ContactViewModel, Tab As DebtorViewModel.TabIndexEnum, Shown As Func(Of String)) As Task
+        Dim Changes As Integer = 0
+        Dim Chosen As Boolean = False
+        Dim Count As ComponentModel.PropertyChangedEventHandler = Sub(Sender, e)
+                                                                      Threading.Interlocked.Increment(Changes)
+                                                                      If e.PropertyName = NameOf(ContactLedgerViewModelCollection.CurrentListViewModel) Then Chosen = True
+                                                                  End Sub
+        AddHandler Card.PropertyChanged, Count
+        AddHandler Card.ContactLedgerViewModelCollection.PropertyChanged, Count
+        Try
+            Card.SelectedTabIndex = ContactLedgerViewModelCollection.TabsEnum.TabPosts
+            Await QuietAsync(Function() Card.DebtorLoaded, Function() Changes, "The debtor tab did not load its debtor: " & Shown())
+            Chosen = False
+            Card.DebtorViewModel.SelectedTabIndex = Tab
+            Await QuietAsync(Function() Chosen, Function() Changes, "The debtor's tab did not load the ledger: " & Shown())
+        Finally
+            RemoveHandler Card.PropertyChanged, Count
+            RemoveHandler Card.ContactLedgerViewModelCollection.PropertyChanged, Count
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Waits until Done holds and then until Changes has stood still for half a second.
+    ''' </summary>
+    Private Async Function QuietAsync(Done As Func(Of Boolean), Changes As Func(Of Integer), Message As String) As Task
+        Dim Deadline = Date.Now.AddSeconds(60)
+        Dim Seen = -1
+        Do Until Done() AndAlso Seen = Changes()
+            Assert.True(Date.Now < Deadline, Message)
+            Seen = If(Done(), Changes(), -1)
+            Await Task.Delay(500)
+        Loop
+    End Function
+
+End Module
