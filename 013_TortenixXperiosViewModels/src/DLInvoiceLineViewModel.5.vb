@@ -142,9 +142,13 @@ Partial Public Class DLInvoiceLineViewModel
     ''' </summary>
     Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
 
-        ' Unlike UpdateLKDataAsync, this does not create the lookup view model first, so one must
-        ' already exist.
+        ' A new line (Post Invoice's Add Line) has no lookup row yet: it gets an empty one, as
+        ' UpdateLKDataAsync makes it, which holds its model and so reads nothing.
+        If Me.LKDLInvoiceLineViewModel Is Nothing Then Me.InitLookupViewModel()
         Await Me.LKDLInvoiceLineViewModel.EnsureItemLoadedAsync(Me.ID)
+        ' The lists the line chooses from (VAT codes, service types, ledger codes ...) are its
+        ' collection's, loaded once for all its lines.
+        Return Await Me.ParentCollection.LoadLookupsAsync()
 
     End Function
 

@@ -439,8 +439,29 @@ Partial Public Class DataServer
             Next
             Tx.Commit()
         End Using
+        UpdateDependants(Db, Table, Models)
         Return New ServerReplyContext
     End Function
+
+    ''' <summary>
+    ''' The dependants each model carries (the rows of its {Dependant}s list for each ...Model
+    ''' member of {Model}DependantEnum, as ReadContactsAndDependants reads them back by the model's
+    ''' key) stored after it, each by its own ObjectState.
+    ''' </summary>
+    Private Sub UpdateDependants(Db As SqliteConnection, Table As ModelTable, Models As IEnumerable(Of IBaseModel))
+        Dim Name = Table.ModelType.Name.Substring(0, Table.ModelType.Name.Length - "Model".Length)
+        Dim DependantEnum = ModelSource.ModelAssembly.GetType(ModelSource.ModelNamespace & Name & "DependantEnum", False, True)
+        If DependantEnum Is Nothing Then Return
+        For Each Field In DependantEnum.GetFields(BindingFlags.Public Or BindingFlags.Static).Where(Function(f) f.Name.EndsWith("Model"))
+            Dim Dependant = GetModelTable(Field.Name.Substring(0, Field.Name.Length - "Model".Length))
+            Dim ListProp As PropertyInfo = Nothing
+            If Dependant Is Nothing OrElse Not Table.Properties.TryGetValue(Field.Name & "s", ListProp) Then Continue For
+            Dim Rows = Models.SelectMany(Function(Model) If(CType(ListProp.GetValue(Model), IEnumerable)?.Cast(Of IBaseModel), {})).ToList()
+            If Rows.Count = 0 Then Continue For
+            EnsureTable(Db, Dependant)
+            UpdateModels(Db, Dependant, Rows)
+        Next
+    End Sub
 
     ''' <summary>
     ''' The tables of this database changed since Since (each with its last change), and the rows
