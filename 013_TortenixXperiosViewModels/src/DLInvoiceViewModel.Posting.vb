@@ -43,11 +43,13 @@ Partial Public Class DLInvoiceViewModel
     Public Property ExternalKey As String = ""
 
     ''' <summary>
-    ''' The ledger the invoice is the head of: its TransID, which its lines and postings carry as
-    ''' their InvoiceTransID.
+    ''' The ledger entry the invoice's mail links (SendPrintInvoiceEmailAsync, SendPrintCreditEmailAsync):
+    ''' the credit note chosen among its postings (CurrentRelatedTransaction, which Email Credit
+    ''' Link asks for), else the invoice itself, its TransID.
     ''' </summary>
     Public ReadOnly Property Ledger As Guid
         Get
+            If CurrentRelatedTransaction IsNot Nothing AndAlso CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerCredit Then Return CurrentRelatedTransaction.TransID
             Return TransID
         End Get
     End Property

@@ -42,11 +42,8 @@ Partial Public Class DataServer
     Private Function QueueActivity(Db As SqliteConnection, Activity As ContactActivityModel) As ServerReplyContext
         Dim ActivityTable = GetModelTable("ContactActivity")
         EnsureTable(Db, ActivityTable)
-        Dim Reply = UpdateModels(Db, ActivityTable, {Activity})
-        If Not Reply.Success Then Return Reply
-        Dim ItemTable = GetModelTable("ContactActivityItem")
-        EnsureTable(Db, ItemTable)
-        Return UpdateModels(Db, ItemTable, Activity.ContactActivityItemModels)
+        ' Its items are its dependants, stored with it.
+        Return UpdateModels(Db, ActivityTable, {Activity})
     End Function
 
 End Class

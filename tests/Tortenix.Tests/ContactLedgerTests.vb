@@ -235,6 +235,37 @@ Public Class ContactLedgerTests
         End Using
     End Function
 
+    <Fact>
+    Public Async Function EmailCreditLinkMailsTheCreditNoteChosenToTheDebtor() As Task
+        Dim Stored = Await StoreDebtorAsync("Jo Marsh")
+        Dim Fees As New DLInvoiceModel With {.TransNo = 3, .Debtor = Stored.Debtor.ContactID, .TransValue = 120, .Status = "N", .InvoiceHeading = "Lessons"}
+        Await StoreInvoicesAsync(Fees)
+        Dim Credit As New DLAdjustmentModel With {.TransNo = 9, .TransType = XperiosEnums.TransTypeEnum.DebtorLedgerCredit, .Debtor = Stored.Debtor.ContactID,
+            .InvoiceTransID = Fees.TransID, .GoodsValue = -20, .TransDate = Date.Today, .Narrative = "Credit re Lessons"}
+        Using Proxy As New DLAdjustmentProxy
+            Assert.True((Await Proxy.UpdateDLAdjustmentModelAsync(Credit)).Success)
+        End Using
+        Await StartConsoleAsync()
+        Dim Card = Await OpenContactAsync(Stored.Debtor)
+        Dim Ledger = Await ChooseDebtorTabAsync(Card, DebtorViewModel.TabIndexEnum.TabInvoices)
+
+        ' The credit note chosen among the invoice's postings, then Email Credit Link pressed.
+        Dim Invoice = CType(Ledger.CurrentListViewModel, DLInvoiceViewModel)
+        Await Invoice.EnsureAssociatedTransactionsLoadedAsync()
+        Invoice.CurrentRelatedTransaction = Invoice.RelatedTransactions.Single(Function(x) x.TransID = Credit.TransID)
+        Assert.True(Ledger.ShowToolBarTool("EmailCreditLink"))
+        Await ToolbarAsync(Card, "EmailCreditLink")
+
+        Using Proxy As New ContactActivityItemProxy
+            Dim Queued = Await Proxy.GetContactActivityItemModelListByLinkTypeLinkIDAsync(XperiosEnums.TransTypeEnum.DebtorLedgerCredit, Credit.TransID)
+            Assert.True(Queued.Success, Queued.ErrorContext?.Message)
+            Dim Mail = Assert.Single(Queued.ModelList)
+            Assert.Equal(Stored.Debtor.ContactID, Mail.ContactID)
+            Assert.Equal("payer@example.org", Mail.ToAddress)
+        End Using
+        Assert.Equal("", Answers.Shown)
+    End Function
+
     ''' <summary>
     ''' The platform's UI calls (030's PlatformHelper in the program): error messages are kept,
     ''' plain messages pass, questions are answered Yes and UI work runs at once.

@@ -134,19 +134,4 @@ Partial Public Class LedgerAndSLATests
         Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
     End Function
 
-    <Fact>
-    Public Async Function EmailCreditLinkKeyQueuesTheCreditMemoToTheDebtor() As Task
-        Dim Opened = Await OpenDebtorInvoiceAsync("Jo Marsh", DebtorViewModel.TabIndexEnum.TabInvoices)
-        Await ToolbarAsync(Opened.Card, "EmailCreditLink")
-
-        Using Proxy As New ContactActivityItemProxy
-            Dim Queued = Await Proxy.GetContactActivityItemModelListByLinkTypeLinkIDAsync(XperiosEnums.TransTypeEnum.DebtorLedgerCredit, Opened.Invoice.TransID)
-            Assert.True(Queued.Success, Queued.ErrorContext?.Message)
-            Dim Mail = Assert.Single(Queued.ModelList)
-            Assert.Equal(Opened.Debtor.ContactID, Mail.ContactID)
-            Assert.Equal("payer@example.org", Mail.ToAddress)
-        End Using
-        Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
-    End Function
-
 End Class
