@@ -362,6 +362,27 @@ Partial Public Class DLRefundViewModel
         InitialiseViewModel()
     End Sub
 
+    ''' <summary>
+    ''' Tests to see if the ItemModel has been loaded from the DB. If not attempts to load it.
+    ''' </summary>
+    ''' <returns>replycontext returned by GetItem</returns>
+    ''' <remarks>should only be called immediatly before attempting to save an item</remarks>
+    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+        ' New items go through GetItemAsync. An existing loaded item returns an empty reply
+        ' without reloading. A record not loaded is read by its key (the lookup row's): the
+        ' ledger's refunds, the refund approval task's among them, are attached view models,
+        ' which GetItemAsync without a key refuses to read for.
+        If ItemModel IsNot Nothing Then
+            If ItemModel.IsNew Then
+                Return Await GetItemAsync()
+            Else 'existing record already loaded, no need to reload
+                Return New ServerReplyContext
+            End If
+        Else 'record not loaded
+            Return Await GetItemAsync(TransID)
+        End If
+    End Function
+
     Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         Dim ServerReplyContext As New ServerReplyContext
         ' Attached view models never read; the refusal is returned as a display message, not

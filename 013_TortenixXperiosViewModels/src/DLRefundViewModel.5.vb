@@ -67,15 +67,6 @@ Partial Public Class DLRefundViewModel
 
 #Region " CRUD "
 
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-        ' This only fetches when nothing is loaded yet. Otherwise it returns an empty reply
-        ' without reloading.
-        If ItemModel Is Nothing Then
-            Return Await GetItemAsync(0)
-        End If
-        'Already loaded
-        Return New ServerReplyContext
-    End Function
 
 
 #End Region

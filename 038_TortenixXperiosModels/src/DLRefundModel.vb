@@ -91,6 +91,13 @@ Public Class DLRefundModel
     End Function
 
     ''' <summary>
+    ''' True while the refund is new: added and not yet saved.
+    ''' </summary>
+    Public Function IsNew() As Boolean
+        Return IsAdded()
+    End Function
+
+    ''' <summary>
     ''' Single-letter codes stored in the Status column.
     ''' </summary>
     Public Class StatusEnum

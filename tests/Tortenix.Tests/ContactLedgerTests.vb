@@ -267,6 +267,69 @@ Public Class ContactLedgerTests
     End Function
 
     ''' <summary>
+    ''' The refund of a task of the refund approval list opened, as a click on the task opens it
+    ''' (the list's SelectedItem); the refund the task shows is returned once it is shown.
+    ''' </summary>
+    Private Async Function OpenRefundTaskAsync(Tasks As RefundApprovalTaskViewModelCollection, Refund As DLRefundModel) As Task(Of DLRefundViewModel)
+        Dim Desktop = XperiosViewModel.DesktopTasksViewModel
+        Desktop.TaskItemView = Nothing
+        Tasks.TaskViewModelList.Single(Function(x) x.ID = Refund.TransID).ItemClicked()
+        Await UntilAsync(Function() Desktop.TaskItemView IsNot Nothing AndAlso Not Desktop.IsBusy, "The refund task was not shown")
+        Return CType(CType(Desktop.TaskItemView, XperiosConsoleTests.TestView).DataContext, DLRefundViewModel)
+    End Function
+
+    ''' <summary>
+    ''' Presses a key of the refund the task shows (its MenuBarButtonCommand) and waits until the
+    ''' task has closed, its refund saved.
+    ''' </summary>
+    Private Async Function DecideRefundAsync(Refund As DLRefundViewModel, Key As String) As Task
+        CType(Refund.MenuBarButtonCommand, Action(Of Object))(Key)
+        Await UntilAsync(Function() XperiosViewModel.DesktopTasksViewModel.TaskItemView Is Nothing, Key & " did not close the task")
+    End Function
+
+    <Fact>
+    Public Async Function RefundTasksAcceptedAndRejectedAreStoredSo() As Task
+        Dim Stored = Await StoreDebtorAsync("Lea Marsh")
+        Dim Fees As New DLInvoiceModel With {.TransNo = 5, .Debtor = Stored.Debtor.ContactID, .TransValue = 120, .Status = "N", .InvoiceHeading = "Lessons"}
+        Await StoreInvoicesAsync(Fees)
+        Dim Refunds = {20D, 30D}.Select(Function(Value, No) New DLRefundModel With {.TransID = Guid.NewGuid, .TransNo = 8 + No, .TransDate = Date.Today, .TransType = XperiosEnums.TransTypeEnum.DebtorLedgerRefund,
+            .Debtor = Stored.Debtor.ContactID, .TransValue = Value, .Status = "P", .InvoiceTransID = Fees.TransID, .Narrative = "Lesson cancelled"}).ToList()
+        Using Proxy As New DLRefundProxy
+            Dim Saved = Await Proxy.UpdateDLRefundModelListAsync(Refunds)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Await StartConsoleAsync()
+
+        ' Tasks, then Refund Approvals, as the menu's buttons press them. The desktop's task types
+        ' come from its scan of the loaded assemblies, which Mono fails once other tests have
+        ' loaded WPF types: the refund approval type is then listed as the scan lists it.
+        Dim Desktop = XperiosViewModel.DesktopTasksViewModel
+        If Not If(Desktop.XperiosTaskTypesList?.Any(Function(x) x.TaskType = "DLRefundAuthorise"), False) Then
+            Desktop.XperiosTaskTypesList = {New XperiosTaskType With {.Type = GetType(RefundApprovalTaskViewModelCollection), .TaskType = "DLRefundAuthorise", .TaskTypeDsc = "Refund Approvals"}}
+        End If
+        Dim Press = CType(Console.MenuBarButtonCommand, Action(Of Object))
+        Press("Tasks_Band")
+        Press("DLRefundAuthorise")
+        Await UntilAsync(Function() If(TryCast(Desktop.SelectedTaskViewModelCollection, RefundApprovalTaskViewModelCollection)?.TaskViewModelList.Count, 0) = 2, "The refund approvals were not listed")
+        Dim Tasks = CType(Desktop.SelectedTaskViewModelCollection, RefundApprovalTaskViewModelCollection)
+        Dim Accepted = Await OpenRefundTaskAsync(Tasks, Refunds(0))
+        Assert.NotNull(Accepted.ItemModel)
+        Await DecideRefundAsync(Accepted, "Accept")
+        Dim Rejected = Await OpenRefundTaskAsync(Tasks, Refunds(1))
+        Await DecideRefundAsync(Rejected, "Reject")
+
+        Using Proxy As New DLRefundProxy
+            Dim Read = Await Proxy.GetDLRefundModelAsync(Refunds(0).TransID, DLRefundDependantEnum.DLRefundLineModel)
+            Assert.Equal("A", Read.Model.Status)
+            Dim Line = Assert.Single(Read.Model.DLRefundLineModels)
+            Assert.Equal((20D, "Manually Refunded"), (Line.TransValue, Line.ManualRef))
+            Read = Await Proxy.GetDLRefundModelAsync(Refunds(1).TransID, 0)
+            Assert.Equal("R", Read.Model.Status)
+        End Using
+        Assert.Equal("", Answers.Shown)
+    End Function
+
+    ''' <summary>
     ''' The platform's UI calls (030's PlatformHelper in the program): error messages are kept,
     ''' plain messages pass, questions are answered Yes and UI work runs at once.
     ''' </summary>
@@ -316,7 +379,8 @@ Public Class ContactLedgerTests
     End Class
 
     ''' <summary>
-    ''' The views (030's ViewLoader in the program): each is a stand-in that takes its data context.
+    ''' The views (030's ViewLoader in the program): each is a stand-in that takes its data context
+    ''' (a view got by name is given its data context at once).
     ''' </summary>
     Private Class TestViews
         Inherits RealProxy
@@ -327,7 +391,11 @@ Public Class ContactLedgerTests
 
         Public Overrides Function Invoke(Message As IMessage) As IMessage
             Dim Method = CType(Message, IMethodCallMessage)
-            Dim Result As Object = If(Method.MethodName.StartsWith("Get") AndAlso CType(Method.MethodBase, Reflection.MethodInfo).ReturnType Is GetType(Object), New XperiosConsoleTests.TestView, Nothing)
+            Dim Result As XperiosConsoleTests.TestView = Nothing
+            If Method.MethodName.StartsWith("Get") AndAlso CType(Method.MethodBase, Reflection.MethodInfo).ReturnType Is GetType(Object) Then
+                Result = New XperiosConsoleTests.TestView
+                If Method.ArgCount = 2 Then Result.DataContext = Method.Args(1)
+            End If
             Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
         End Function
     End Class
