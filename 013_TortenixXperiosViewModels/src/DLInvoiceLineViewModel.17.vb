@@ -366,57 +366,53 @@ Public Partial Class DLInvoiceLineViewModel
 
        End Function
 
-       ''' <summary>
-       ''' The posting screen's Modified flag follows this line's flag, so its Save buttons wait
-       ''' until the line itself is modified.
-       ''' </summary>
-       Public Overrides Sub ModifiedChanged()
+    Public Overrides Sub ModifiedChanged()
+        ' Only credit adjustment entry and plain invoice lines pass their modified flag to the
+        ' hosting post transaction.
+        Select Case UseAs
+            Case UseAsEnum.DLCreditAdjustmentEntry, UseAsEnum.DLInvoiceLine
+                If PostTransactionViewModel IsNot Nothing Then
+                    PostTransactionViewModel.Modified = Modified
+                End If
+        End Select
+    End Sub
 
-           'Used so Save buttons are not enabled until modification
-           'of fee entry complete from item selection
-           If PostTransactionViewModel IsNot Nothing Then
-               PostTransactionViewModel.Modified = Me.Modified
-           End If
+    ''' <summary>
+    ''' The base runs first so the change is recorded before any recalculation. Fees recalculate
+    ''' only in EditMode, so loading or viewing a line never changes its values.
+    ''' </summary>
+    Public Overrides Sub PropertyModified(Of P)(PropertyName As String, OldValue As P, Optional SetModified As Boolean = True)
 
-       End Sub
+        MyBase.PropertyModified(Of P)(PropertyName, OldValue, SetModified)
 
-       Public Overrides Sub PropertyModified(Of P)(PropertyName As String, OldValue As P, Optional SetModified As Boolean = True)
+        If ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
+            Select Case PropertyName
+                Case "VATCode"
+                    ' Takes the rate from the tax code's lookup before recalculating, so the fee
+                    ' uses the new code's rate.
+                    VATRate = Me.VATCode_VATCodeLK.VATRate
+                    CalculateFee()
+                Case "Cost", "Discount", "Bursary1Amt", "Bursary2Amt", "VATRate",
+                     "Remission", "RemissionAmt", "SubsidyAmt", "DiscountCodeAmt"
+                    CalculateFee()
+                Case "Bursary1"
+                    ' Unticking a bursary zeroes its amount, so an unticked bursary never carries
+                    ' a value into the fee.
+                    If Bursary1_IsChecked = False Then
+                        Bursary1Amt = 0D
+                    End If
+                Case "Bursary2"
+                    If Bursary2_IsChecked = False Then
+                        Bursary2Amt = 0D
+                    End If
+                Case "ServiceType"
+                    RaisePropertyChanged("Remission_Visible")
+                Case Else
 
-           ' The base handling runs first, before any fee recalculation is scheduled.
-           MyBase.PropertyModified(Of P)(PropertyName, OldValue, SetModified)
+            End Select
+        End If
 
-           ' Changes made outside edit mode, or while IsCalculating is set, never trigger a
-           ' recalculation. This keeps the fee calculation's own writes from scheduling another
-           ' calculation.
-           If ViewMode <> TortenixCoreEnums.ViewModeEnum.EditMode OrElse IsCalculating Then Return
-
-           ' A property has been modified (changed value) so we may want to recalculate the fee
-           Select Case PropertyName
-
-               Case "VATCode"
-                   ' Setting VATRate re-enters this method as a "VATRate" change, which
-                   ' recalculates again.
-                   Me.VATRate = VATCode_VATCodeLK.VATRate
-                   CalculateFee()
-
-               ' Each of these fields feeds the fee.
-               Case "Cost", "Discount", "Bursary1Amt", "Bursary2Amt", "VATRate", "Remission", "RemissionAmt", "SubsidyAmt", "DiscountCodeAmt", "ServiceType"
-                   CalculateFee()
-
-               ' Special handlers for the bursary so unchecking the checkbox will reset the bursary amount to zero
-               Case "Bursary1"
-                   ' Zeroing the amount re-enters this method as a "Bursary1Amt" change, which
-                   ' schedules the recalculation.
-                   If Not Bursary1_IsChecked Then Bursary1Amt = 0
-
-               Case "Bursary2"
-                   ' Zeroing the amount re-enters this method as a "Bursary2Amt" change, which
-                   ' schedules the recalculation.
-                   If Not Bursary2_IsChecked Then Bursary2Amt = 0
-
-           End Select
-
-       End Sub
+    End Sub
 
 	''' <summary>
 	''' Notspecified leaves the field's visibility to the default rules. A Hide or Show result

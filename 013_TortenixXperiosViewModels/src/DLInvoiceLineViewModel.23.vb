@@ -10,66 +10,64 @@ Partial Public Class DLInvoiceLineViewModel
     Inherits ContactLedgerViewModel
 
     ''' <summary>
-    ''' The order of the Calculate calls must match the running-amount table for the same
-    ''' CalculationOrder, because each step reads amounts that earlier steps have set.
+    ''' The flag is cleared first so that any call back into CalculateFee while the steps below run
+    ''' returns at once instead of recursing. It is set True again afterwards even when UseAs
+    ''' matches none of the listed kinds.
     ''' </summary>
     Public Sub CalculateFee()
-        If PerformCalculation Then
-            'Can cause recursive infinite loops so always disable recalculation 
-            '(can be called mid-calculation and should not restart calculation only restart on propertychange)
-            PerformCalculation = False
-            ' Other UseAs values skip every calculation and raise no property change. They only
-            ' restore PerformCalculation.
-            If UseAs = UseAsEnum.DLDebitAdjustmentEntry _
-            Or UseAs = UseAsEnum.DLCreditAdjustmentEntry _
-            Or UseAs = UseAsEnum.TuitionApplicantInvoiceLine _
-            Or UseAs = UseAsEnum.GroupMembershipInvoiceLine _
-            Or UseAs = UseAsEnum.DLInvoiceLine Then
-                ' A CalculationOrder other than 1, 2 or 3 runs no step, but the nett value change
-                ' is still raised.
+        If Me.PerformCalculation = True Then
+            Me.PerformCalculation = False
+
+            If Me.UseAs = UseAsEnum.DLDebitAdjustmentEntry OrElse
+               Me.UseAs = UseAsEnum.DLCreditAdjustmentEntry OrElse
+               Me.UseAs = UseAsEnum.TuitionApplicantInvoiceLine OrElse
+               Me.UseAs = UseAsEnum.GroupMembershipInvoiceLine OrElse
+               Me.UseAs = UseAsEnum.DLInvoiceLine Then
+                ' DiscountCode is always applied first and VAT always last. The three orders
+                ' differ only in where Subsidy and Remission fall relative to the sibling and
+                ' multi-activity discounts. Any other CalculationOrder value runs no step, but the
+                ' change notifications below are still raised.
                 Select Case XperiosViewModel.CurrentConfiguration.CalculationOrder
-
                     Case 1
-                        'DC, Subsidy, Sibling, Multi, Remission,VAT
                         CalculateDiscountCode()
                         CalculateSubsidy()
                         CalculateSiblingDiscount()
                         CalculateMultiActivityDiscount()
                         CalculateRemission()
                         CalculateVAT()
-
                     Case 2
-                        'DC, Subsidy, Remission, Sibling, Multi, VAT
                         CalculateDiscountCode()
                         CalculateSubsidy()
                         CalculateRemission()
                         CalculateSiblingDiscount()
                         CalculateMultiActivityDiscount()
                         CalculateVAT()
-
                     Case 3
-                        'DC, Remission, Sibling, Multi, Subsidy, VAT
                         CalculateDiscountCode()
                         CalculateRemission()
                         CalculateSiblingDiscount()
                         CalculateMultiActivityDiscount()
                         CalculateSubsidy()
                         CalculateVAT()
-
                 End Select
-                ' Only an invoice line refreshes its parent's totals. Adjustment entries refresh
-                ' their own nett value only.
-                If UseAs = UseAsEnum.DLInvoiceLine Then
-                    ParentCollection.ParentViewModel.RaisePropertyChanged("LineGoodsTotal_Formatted")
-                    ParentCollection.ParentViewModel.RaisePropertyChanged("LineVATTotal_Formatted")
-                    ParentCollection.ParentViewModel.RaisePropertyChanged("LineTransValueTotal_Formatted")
+
+                ' Invoice lines must sit in a ParentCollection with a ParentViewModel. Here both
+                ' are dereferenced without a check so that the invoice totals refresh after every
+                ' recalculation.
+                If Me.UseAs = UseAsEnum.DLInvoiceLine Then
+                    Me.ParentCollection.ParentViewModel.RaisePropertyChanged("LineGoodsTotal_Formatted")
+                    Me.ParentCollection.ParentViewModel.RaisePropertyChanged("LineVATTotal_Formatted")
+                    Me.ParentCollection.ParentViewModel.RaisePropertyChanged("LineTransValueTotal_Formatted")
 
                 End If
-                RaisePropertyChanged("NettValue_Formatted")
+
+                Me.RaisePropertyChanged("NettValue_Formatted")
+
             End If
-            ' Nothing restores this flag if a step throws, so later calls would then do nothing.
-            PerformCalculation = True
+
+            Me.PerformCalculation = True
         End If
+
     End Sub
 
 #Region "Database Retrieval"

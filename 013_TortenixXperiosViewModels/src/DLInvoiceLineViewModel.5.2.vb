@@ -33,6 +33,83 @@ Partial Public Class DLInvoiceLineViewModel
 
 #Region " FilterLookup "
 
+    ''' <summary>
+    ''' Every ServiceType branch casts each item to ILKServiceTypeViewModel, so a list of any other
+    ''' type throws InvalidCastException. Archived service types are never offered.
+    ''' </summary>
+    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(ByVal LKName As String, ByVal LKList As List(Of T)) As List(Of T)
+
+        Select Case LKName
+            Case "ServiceType"
+                ' Yearly (InvoiceType 1) and termly (InvoiceType 2) invoices accept the same
+                ' category set and differ only in InvoiceFrequency. Invoice types not listed fall
+                ' back to the base filter.
+                If Me.DLInvoiceViewModel IsNot Nothing Then
+                    Select Case Me.DLInvoiceViewModel.InvoiceType
+                        Case 1
+                            Return LKList.Where(Function(x) CType(x, ILKServiceTypeViewModel).Archive = False AndAlso
+                                                                        CType(x, ILKServiceTypeViewModel).InvoiceFrequency = "Y" AndAlso (
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 8 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 6 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 1 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 3 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 10 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 12 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 13 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 14 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 4 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 15
+                                                                )
+                                                    ).ToList
+                        Case 2
+                            Return LKList.Where(Function(x) CType(x, ILKServiceTypeViewModel).Archive = False AndAlso
+                                                                        CType(x, ILKServiceTypeViewModel).InvoiceFrequency = "T" AndAlso (
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 8 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 6 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 1 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 3 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 10 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 12 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 13 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 14 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 4 OrElse
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 15
+                                                                )
+                                                    ).ToList
+                        Case 11
+                            Return LKList.Where(Function(x) CType(x, ILKServiceTypeViewModel).Archive = False AndAlso
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 5
+                                                    ).ToList
+                        Case 12
+                            Return LKList.Where(Function(x) CType(x, ILKServiceTypeViewModel).Archive = False AndAlso
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 2
+                                                    ).ToList
+                        Case 15
+                            Return LKList.Where(Function(x) CType(x, ILKServiceTypeViewModel).Archive = False AndAlso
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 7
+                                                    ).ToList
+                        Case 13
+                            Return LKList.Where(Function(x) CType(x, ILKServiceTypeViewModel).Archive = False AndAlso
+                                                                        CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 9
+                                                    ).ToList
+                        Case Else
+                            Return MyBase.FilterLookup(LKName, LKList)
+                    End Select
+
+                Else
+                    ' Without an owning invoice, every non-archived type except category 11 is
+                    ' offered.
+                    Return LKList.Where(Function(x) CType(x, ILKServiceTypeViewModel).Archive = False AndAlso
+                                                                      Not CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = 11
+                                                   ).ToList
+                End If
+
+
+            Case Else
+                Return MyBase.FilterLookup(LKName, LKList)
+        End Select
+
+    End Function
 
 #End Region
 

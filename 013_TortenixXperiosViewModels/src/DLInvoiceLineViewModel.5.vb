@@ -106,7 +106,9 @@ Partial Public Class DLInvoiceLineViewModel
     ''' <returns>ReplyContext - How the save performance is reported back to the UI</returns>
     Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
 
-        Return Await MyBase.SaveDataAsync()
+        Xlog(2, "Start Save Data")
+
+        Return Await Me.DBUpdateAsync(Me.ItemModel.ID)
 
     End Function
 

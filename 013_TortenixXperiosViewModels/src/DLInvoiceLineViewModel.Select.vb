@@ -33,6 +33,13 @@ Partial Public Class DLInvoiceLineViewModel
     End Function
 
     ''' <summary>
+    ''' The line's record (ID its key) saved through DLInvoiceLineProxy; the proxy's reply is returned.
+    ''' </summary>
+    Private Async Function DBUpdateAsync(ID As Guid) As Task(Of ServerReplyContext)
+        Return Await New DLInvoiceLineProxy(UseMaster, False).UpdateDLInvoiceLineModelAsync(ItemModel)
+    End Function
+
+    ''' <summary>
     ''' The line shown again over the record just read through DLInvoiceLineProxy: its values are
     ''' set up again and, freshly read, it is not modified.
     ''' </summary>

@@ -54,4 +54,26 @@ Partial Public Class DLInvoiceViewModel
 
     End Function
 
+    Public Overloads Async Function LoadPaymentScheduleAsync() As Task(Of ServerReplyContext)
+        If Not Me.PaymentScheduleLoaded Then
+            ' Skips the server lookup when the schedule is already in the collection.
+            If PaymentSchedule IsNot Nothing AndAlso Not PaymentScheduleViewModelCollection.VmList.Any(Function(x) x.ID = PaymentSchedule) Then
+
+                Dim CardSchedulReply As ServerObjectReplyContext(Of PaymentScheduleViewModel) = Await PaymentScheduleViewModelCollection.GetLookupItemAsync(PaymentSchedule)
+                If Not CardSchedulReply.Success Then
+                    DisplayErrorMessage("LoadAsync Card Schedule", CardSchedulReply.ErrorContext)
+                    Return CardSchedulReply
+                End If
+
+                Dim PaymentScheduleLinesLoadReply As ServerReplyContext = Await LoadPaymentScheduleLinesAsync(Me.RelatedPaymentSchedule)
+
+                ' Set only on this path; with no schedule, or one already in the collection, the
+                ' check runs again on every call.
+                Me.PaymentScheduleLoaded = True
+            End If
+        End If
+
+        Return New ServerReplyContext
+    End Function
+
 End Class

@@ -28,17 +28,16 @@ Public Partial Class DLInvoiceViewModel
 
 #Region "Functions"      
     Public Function AddDLInvoiceLine() As DLInvoiceLineViewModel
-        ' The line model is created on the invoice model first. The view model only wraps that
-        ' model and joins DLInvoiceLineViewModelCollection.
-        Dim nItemModel As DLInvoiceLineModel = ItemModel.AddDLInvoiceLine
-        Dim nViewModel As New DLInvoiceLineViewModel(DLInvoiceLineViewModelCollection, True, nItemModel)
 
-        ' The invoice is flagged as modified so the new line counts as an unsaved change. The
-        ' refresh comes after the view model is built, so the list includes the new line.
-        Modified = True
-        DLInvoiceLineViewModelCollection.RefreshCollectionList()
+        Dim NewDataModel As DLInvoiceLineModel = Me.ItemModel.AddDLInvoiceLine()
+        Dim ViewModel As New DLInvoiceLineViewModel(Me.DLInvoiceLineViewModelCollection, True, NewDataModel, Nothing)
 
-        Return nViewModel
+        'flag record as new and modified
+        Me.Modified = True
+
+        Me.DLInvoiceLineViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.MovetoLastRec)
+
+        Return ViewModel
     End Function
 
 

@@ -444,20 +444,42 @@ Partial Public Class DLInvoiceViewModel
             Await LoadAssociatedTransactionsAsync()
         End If
     End Function
-    Private Async Function LoadAssociatedTransactionsAsync() As Task
-        ' Receipts and adjustments are matched on InvoiceId, and refunds and event bookings on
-        ' AssociatedTransactionId. All four go into the same collection between RegisterWork
-        ' and UnRegisterWork.
-        ContactLedgerViewModelCollection.RegisterWork(True)
-        Await FillComboChildListAsync(ContactLedgerViewModelCollection, "InvoiceId", 44, "DlReceiptModel")
-        Await FillComboChildListAsync(ContactLedgerViewModelCollection, "InvoiceId", 44, "DlAdjustmentModel")
-        Await FillComboChildListAsync(ContactLedgerViewModelCollection, "AssociatedTransactionId", 44, "DlRefundModel")
-        Await FillComboChildListAsync(ContactLedgerViewModelCollection, "AssociatedTransactionId", 47, "DlEventBookingModel")
-        ContactLedgerViewModelCollection.UnRegisterWork()
-        ' The flag is set only after all four loads, so Payments does not switch to summing a
-        ' partly filled list.
-        AssociatedTransactionsLoaded = True
-    End Function
+	''' <summary>
+	''' The loaded flag is set before the await, so a call made while the lookup is running
+	''' skips it.
+	''' </summary>
+	Private Async Function LoadAssociatedTransactionsAsync() As Task
+
+		If AssociatedTransactionsLoaded = False Then
+
+			AssociatedTransactionsLoaded = True
+
+			Dim server_reply_context = Await ParentCollection.LoadLookupAssociatedTransactionsAsync(Debtor, TransID)
+
+			If server_reply_context.Success = False Then
+
+				DisplayErrorMessage("Load Ledger Transactions", server_reply_context.ErrorContext, Nothing)
+
+				' A failed lookup returns here, so the invoice lines are not loaded on this
+				' call.
+				Return
+
+			End If
+
+		End If
+
+		' This runs even when the associated transactions were already loaded.
+		' LoadChildInvoiceLinesAsync keeps its own loaded guard.
+		Dim reply_context = Await LoadChildInvoiceLinesAsync()
+
+		If reply_context.Success = False Then
+
+			DisplayErrorMessage("Load Ledger Transactions", reply_context.ErrorContext, Nothing)
+
+		End If
+
+
+	End Function
     Public Async Function LoadChildInvoiceLinesAsync() As Task(Of ServerReplyContext)
         Return Await FillComboChildListAsync(DLInvoiceLineViewModelCollection, "InvoiceId", 44, "DlInvoiceLineModel")
     End Function
@@ -473,9 +495,19 @@ Partial Public Class DLInvoiceViewModel
         End Get
     End Property
     Public Async Function LoadPaymentScheduleLinesAsync() As Task(Of ServerReplyContext)
-        ' The matching schedule must already be loaded by LoadPaymentScheduleAsync, because
-        ' its line collection is read here.
-        Return Await FillComboChildListAsync(PaymentScheduleViewModel.PaymentScheduleLineViewModelCollection, "PaymentSchedule", 46, "DlPaymentScheduleLineModel")
+        ' Lines load only while the collection is Nothing, so once loaded they are never fetched
+        ' again.
+        If PaymentScheduleViewModel.PaymentScheduleLineViewModelCollection Is Nothing Then
+            Dim reply = Await PaymentScheduleViewModel.LoadLookupPaymentScheduleLinesAsync()
+            If reply.Success = False Then
+                DisplayErrorMessage("LoadAsync Card Schedule Lines", reply.ErrorContext, True, Nothing)
+                Return reply.ToServerReplyContext()
+            End If
+
+            PaymentScheduleViewModel.RaisePropertyChanged("PaymentScheduleLineViewModelCollection")
+        End If
+
+        Return New ServerReplyContext()
     End Function
     Public Async Function LoadCardTransactionsAsync() As Task(Of ServerReplyContext)
         ' The receipt transaction type is passed as the type argument, and rows are matched on

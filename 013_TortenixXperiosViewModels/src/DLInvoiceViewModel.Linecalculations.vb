@@ -17,23 +17,21 @@ Partial Public Class DLInvoiceLineViewModel
 #Region "Calculations"
 
     Private Sub CalculateMultiActivityDiscount()
-
-        ' Only "P" and "V" are handled, and any other type leaves MultiDiscount at its
-        ' previous value. A fixed value larger than the running amount is cut to it, so 15
-        ' against 12 gives 12.
         Select Case MultiDiscountType
+            ' Returning here leaves any earlier MultiDiscount in place rather than setting it to
+            ' zero. A type other than N, P or V also leaves it unchanged.
+            Case "N"
+                Return
             Case "P"
-                MultiDiscount = CalculationRunningAmount(XperiosEnums.CalculationStageEnum.MultiDiscount).Percent(MultiDiscountValue, 2)
-
+                MultiDiscount = DecimalExtensions.Percent(CalculationRunningAmount(XperiosEnums.CalculationStageEnum.AfterSibling), MultiDiscountValue, 2)
             Case "V"
-                MultiDiscount = CDec(MultiDiscountValue)
-                If MultiDiscount > CalculationRunningAmount(XperiosEnums.CalculationStageEnum.MultiDiscount) Then
-                    MultiDiscount = CalculationRunningAmount(XperiosEnums.CalculationStageEnum.MultiDiscount)
-
+                MultiDiscount = MultiDiscountValue
+                ' A value discount is capped at the amount left after the sibling step. A
+                ' percentage discount is not capped.
+                If MultiDiscount > CalculationRunningAmount(XperiosEnums.CalculationStageEnum.AfterSibling) Then
+                    MultiDiscount = CalculationRunningAmount(XperiosEnums.CalculationStageEnum.AfterSibling)
                 End If
-
         End Select
-
     End Sub
 
     Private Sub CalculateSubsidy()

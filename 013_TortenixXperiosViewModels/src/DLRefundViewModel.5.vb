@@ -12,22 +12,20 @@ Partial Public Class DLRefundViewModel
             Case UseAsEnum.DLRefundAuthorise
                 Select Case ToolBarItemKey
                     Case "Authorise"
-                        'Only display if Identity is present e.g. Card Transaction refund
-                        Dim HasIdentity As Boolean = False
-                        ' Authorise appears only when the linked invoice has a card transaction
-                        ' with a positive value and a non-empty reference. With no linked invoice
-                        ' or no card collection, the tool stays hidden.
-                        If LinkedDLInvoiceViewModel?.CardTransactionViewModelCollection IsNot Nothing Then
-                            For Each CardTransViewModel As CardTransactionViewModel In LinkedDLInvoiceViewModel.CardTransactionViewModelCollection.VmList
-                                If CardTransViewModel.TransValue > 0 AndAlso Not CardTransViewModel.CardTransRef = "" Then
-                                    HasIdentity = True
-                                    Exit For
+                        ' The Authorise (card refund) button shows only when the linked invoice
+                        ' has at least one card transaction with a positive value and a non-empty
+                        ' card reference; with no such transaction it is hidden and only a manual
+                        ' Accept remains.
+                        If LinkedDLInvoiceViewModel.CardTransactionViewModelCollection IsNot Nothing Then
+                            For Each CardTransactionViewModel As CardTransactionViewModel In LinkedDLInvoiceViewModel.CardTransactionViewModelCollection.VmList
+                                If CardTransactionViewModel.TransValue > 0 AndAlso CardTransactionViewModel.CardTransRef <> "" Then
+                                    Return True
                                 End If
                             Next
                         End If
-                        Return HasIdentity
+                        Return False
+                    ' Exit, Accept and Reject are always shown in authorise mode.
                     Case Else
-                        ' Every other tool, and every other UseAs mode, is always shown.
                         Return True
                 End Select
             Case Else

@@ -654,4 +654,11 @@ Public Class DLInvoiceLineModel
     End Function
 
 
+    ''' <summary>
+    ''' The line's key, by which it is read and saved: its TransLineID.
+    ''' </summary>
+    Public Function ID() As Guid
+        Return TransLineID
+    End Function
+
 End Class

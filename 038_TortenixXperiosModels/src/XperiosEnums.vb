@@ -107,6 +107,7 @@ Public Class XperiosEnums
 		CostPlusDiscLessSubsidy = Sibling
 		forMultiDiscountValue = MultiActivity
 		MultiDiscount = MultiActivity
+		AfterSibling = MultiActivity
 		CostPlusDiscLessSubsSiblDisc = MultiActivity
 		forRemissionValue = Remission
 		CostPlusDiscLessSubsSiblDiscLessMultiDisc = Remission
