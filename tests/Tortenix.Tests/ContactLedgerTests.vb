@@ -106,8 +106,7 @@ Public Class ContactLedgerTests
         ' The list may have chosen its one row itself as it loaded; the console shows the container
         ' again once the chosen row's card is loaded.
         Await UntilAsync(Function() TryCast(Console.DisplayContainerViewModel.RecordCardViewModel, ContactViewModel)?.ItemModel?.ContactID = Contact.ContactID AndAlso Console.ShowCollectionDisplayContainer, "The contact's card was not loaded")
-        Dim Card = CType(Console.DisplayContainerViewModel.RecordCardViewModel, ContactViewModel)
-        Return Card
+        Return CType(Console.DisplayContainerViewModel.RecordCardViewModel, ContactViewModel)
     End Function
 
     Private Async Function ChooseDebtorTabAsync(Card As ContactViewModel, Tab As DebtorViewModel.TabIndexEnum) As Task(Of ContactLedgerViewModelCollection)
@@ -347,10 +346,6 @@ Public Class ContactLedgerTests
                 Return String.Join(" | ", Errors)
             End Get
         End Property
-
-        Public Sub Note(Text As String)
-            Errors.Enqueue(Text)
-        End Sub
 
         Public Sub Clear()
             Dim Message As String = Nothing
