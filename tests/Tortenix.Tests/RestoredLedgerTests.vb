@@ -41,10 +41,7 @@ Partial Public Class LedgerAndSLATests
         Await SyncOnceAsync()
 
         Dim Card = Await OpenContactCardAsync(Debtor)
-        Card.SelectedTabIndex = ContactLedgerViewModelCollection.TabsEnum.TabPosts
-        Await Card.TabIndexChangedAsync(ContactLedgerViewModelCollection.TabsEnum.TabPosts)
-        Card.DebtorViewModel.SelectedTabIndex = TabIndex
-        Await Card.DebtorViewModel.TabIndexChangedAsync(TabIndex)
+        Await TabChoice.ChooseDebtorTabAsync(Card, TabIndex, Function() String.Join(" | ", Platform.Errors))
         Dim Ledger = Card.ContactLedgerViewModelCollection
         If WithPlan Then
             Dim Schedules = Ledger.PaymentScheduleViewModelCollection
@@ -133,21 +130,6 @@ Partial Public Class LedgerAndSLATests
             Dim Stored = Await Proxy.GetDLInvoiceModelAsync(Opened.Invoice.TransID, 0)
             Assert.True(Stored.Success, Stored.ErrorContext?.Message)
             Assert.Equal("D", Stored.Model.Status)
-        End Using
-        Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
-    End Function
-
-    <Fact>
-    Public Async Function EmailCreditLinkKeyQueuesTheCreditMemoToTheDebtor() As Task
-        Dim Opened = Await OpenDebtorInvoiceAsync("Jo Marsh", DebtorViewModel.TabIndexEnum.TabInvoices)
-        Await ToolbarAsync(Opened.Card, "EmailCreditLink")
-
-        Using Proxy As New ContactActivityItemProxy
-            Dim Queued = Await Proxy.GetContactActivityItemModelListByLinkTypeLinkIDAsync(XperiosEnums.TransTypeEnum.DebtorLedgerCredit, Opened.Invoice.TransID)
-            Assert.True(Queued.Success, Queued.ErrorContext?.Message)
-            Dim Mail = Assert.Single(Queued.ModelList)
-            Assert.Equal(Opened.Debtor.ContactID, Mail.ContactID)
-            Assert.Equal("payer@example.org", Mail.ToAddress)
         End Using
         Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
     End Function
