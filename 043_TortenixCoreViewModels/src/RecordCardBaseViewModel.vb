@@ -1178,8 +1178,14 @@ Partial Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBase
     Private Async Function CheckDelete(ByVal RecordCardDescription As String, Optional ByVal AskConfirmation As Boolean = True) As Task(Of DeleteOptionEnum)
 
         'Checks for links to record and deletes or shows a message
-        Dim ida As New Global.Tortenix.Xperios.DataProxy.SQLManagerProxy
-        Dim msg = Await ida.CheckDeleteAllowedAsync(ItemModel.RecordTypeTable, ItemModel.RecordUniqueID, ItemModel.RecordTypeDependents)
+        ' V5's cards (049, Tortenix.ViewModels) check through V5's proxy (045), Xperios' (013) through 039's.
+        Dim msg As ServerObjectReplyContext(Of String)
+        If Me.GetType().Namespace = "Tortenix.ViewModels" Then
+            Dim ida As New SQLManagerProxy
+            msg = Await ida.CheckDeleteAllowedAsync(ItemModel.RecordTypeTable, ItemModel.RecordUniqueID, ItemModel.RecordTypeDependents, False)
+        Else
+            msg = Await New Global.Tortenix.Xperios.DataProxy.SQLManagerProxy().CheckDeleteAllowedAsync(ItemModel.RecordTypeTable, ItemModel.RecordUniqueID, ItemModel.RecordTypeDependents)
+        End If
         Dim Response As Boolean
         Dim ArchiveResponse As Boolean
 
