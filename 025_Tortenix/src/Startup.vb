@@ -29,6 +29,9 @@ Module Startup
         AddHandler NetworkChange.NetworkAddressChanged, AddressOf AddressChangedCallback
 
         Bootstrapper.UIType = Bootstrapper.UITypeEnum.WPF
+        ' The view models post their screen updates' ends to this thread's dispatcher (as Xperios'
+        ' App_Startup hands them its context), which runs the splash and then the console.
+        Bootstrapper.UIThread_Context = New System.Windows.Threading.DispatcherSynchronizationContext(System.Windows.Threading.Dispatcher.CurrentDispatcher)
         Bootstrapper.isDesignMode = System.ComponentModel.DesignerProperties.GetIsInDesignMode(New System.Windows.DependencyObject)
         Dim appBootstrapper As New WPFBootstrapper
 

@@ -2415,6 +2415,11 @@ Public Class ConsoleViewModel
             'Store the initial menu position
 
             R.DefineInitialMenu(SelectedMenuItem)
+            ' Initialised as a chosen row's card is (CollectionDisplayContainerViewModel.SelectRecordCardAsync),
+            ' as its toolbar's Add and the card's own tools use its dependants at once.
+            R.ParentContainerViewModel = CollectionDisplayContainerViewModel
+            R.DefineDependantViewModels()
+            R.InitialiseViewModel()
 
             Dim v As Object = DirectCast(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).GetMenuItemRecordCardView(SelectedMenuItem.ItemKey)
 
