@@ -293,8 +293,9 @@ Partial Public MustInherit Class UpdateableViewModel
         ' This must follow the per-item SetVisibility calls, because it reads their results.
         Me.HideToolBarSeparators()
 
-        ' Records the coordinator's call list as it stood after this refresh.
-        _previousCallList = ToolbarCoordinator.CallList
+        ' Records the coordinator's call list as it stood after this refresh; a card in no display
+        ' panel (the manager's registration cards) has no coordinator.
+        _previousCallList = ToolbarCoordinator?.CallList
 
     End Sub
 
