@@ -140,6 +140,7 @@ Partial Public Class DataServer
                     Case "connectionmanager/checkconnection"
                         Return New ServerReplyContext
                     Case "errorlog/writeerrorlog"
+                        If ModelSource Is V5Models Then Return WriteV5ErrorLog(Db, JsonConvert.DeserializeObject(Of ErrorContext)(Body), Query("UserID"))
                         Return WriteErrorLog(Db, JsonConvert.DeserializeObject(Of ErrorContext)(Body), Request.Headers("ZendevioID"))
                     Case "synccachemanager/getcachechangedlist"
                         Return GetCacheList(Db, ParseDate(Query("LastSyncDateTime")), String.Equals(Query("SharedOnly"), "True", StringComparison.OrdinalIgnoreCase))
@@ -163,6 +164,10 @@ Partial Public Class DataServer
                     Case "contact/mergematchingcontacts" : Return MergeMatchingContacts(Db, Guid.Parse(Query("PrimaryContactID")))
                 End Select
 
+                If ModelSource Is V5Models Then
+                    Dim V5Reply = V5Route(Db, Controller, Action, Query)
+                    If V5Reply IsNot Nothing Then Return V5Reply
+                End If
                 For RouteNo = 0 To Routes.Length - 1
                     Dim Match = Routes(RouteNo).Match(Action)
                     If Not Match.Success Then Continue For
@@ -215,7 +220,7 @@ Partial Public Class DataServer
     Private Function GetModelTable(Name As String) As ModelTable
         Dim Table As ModelTable = Nothing
         If Tables.TryGetValue(ModelSource.ModelNamespace & Name, Table) Then Return Table
-        Dim ModelType = ModelSource.ModelAssembly.GetType(ModelSource.ModelNamespace & Name & "Model", False, True)
+        Dim ModelType = FindModelType(Name)
         Dim Create = ModelType?.GetMethod("GetCreateSQLite", BindingFlags.Public Or BindingFlags.Static, Nothing, {GetType(Boolean)}, Nothing)
         If ModelType Is Nothing OrElse Not GetType(IBaseModel).IsAssignableFrom(ModelType) Then Return Nothing
         If Create Is Nothing AndAlso Not GetType(RecordCardBaseModel).IsAssignableFrom(ModelType) AndAlso Not GetType(ListBaseModel).IsAssignableFrom(ModelType) Then Return Nothing
@@ -232,12 +237,14 @@ Partial Public Class DataServer
     ''' The table of a record or list model that has no GetCreateSQLite (the configuration, one record
     ''' on the server; a contact activity's attachments), which no local cache holds, so it goes into
     ''' no tblSyncTables; and V5's models: a column for each of the model's own values, keyed on the
-    ''' one named as the model, and the columns that every GetCreateSQLite ends with.
+    ''' one named as the model, and the columns that every GetCreateSQLite ends with (once, where the
+    ''' model declares one of them itself).
     ''' </summary>
     Private Shared Function GetCreateFromProperties(ModelType As Type) As List(Of String)
         Dim Name = ModelType.Name.Substring(0, ModelType.Name.Length - "Model".Length)
         Dim Columns = ModelType.GetProperties(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly).
-            Where(Function(p) p.CanWrite AndAlso p.GetIndexParameters().Length = 0 AndAlso IsColumnType(p.PropertyType)).
+            Where(Function(p) p.CanWrite AndAlso p.GetIndexParameters().Length = 0 AndAlso IsColumnType(p.PropertyType) AndAlso
+                             Not {"Archive", "RecordDeleted", "ModifiedDateTime", "LastSyncDateTime"}.Contains(p.Name)).
             Select(Function(p) $"[{p.Name}]" & If(p.Name = Name, " Primary Key", ""))
         Return New List(Of String) From {$"CREATE TABLE tbl{Name}({String.Join(", ", Columns)}, [Archive], [RecordDeleted] NOT NULL, [ModifiedDateTime], [LastSyncDateTime])"}
     End Function
