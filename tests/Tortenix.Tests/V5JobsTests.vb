@@ -1,0 +1,321 @@
+Imports System.IO
+Imports System.Net.Http
+Imports System.Reflection
+Imports System.Runtime.Remoting.Messaging
+Imports System.Runtime.Remoting.Proxies
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.DataProxy
+Imports Tortenix.Models
+Imports Tortenix.ViewModels
+Imports Tortenix.Xperios.Core
+Imports Xunit
+Imports Zendevio.DataProxy
+Imports Zendevio.Models
+
+' V5's jobs on the data server's stand-in, started as Startup.Main and V5's winSplash start it (the
+' WPF windows aside): the user's rights and menu, a card's toolbar Delete, the Event card's Add and
+' mail, the manager's portal parameters card.
+<Collection("LocalDatabase")>
+Public Class V5JobsTests
+    Implements IDisposable
+
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-v5jobs-" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly Server As StandInServer
+    Private ReadOnly Platform As New TestPlatform
+    Private ReadOnly Views As New TestViews
+    Private ReadOnly ZendevioClient As New HttpClient
+    Private ReadOnly ZendevioID As Guid = Guid.NewGuid
+    Private ReadOnly WasDesignMode As Boolean = Bootstrapper.IsDesignMode
+    Private ReadOnly RanBackgroundThreads As Boolean = Bootstrapper.RunBackgroundThreads
+    Private ReadOnly WasConsole As ConsoleViewModel = EnsembleViewModel.ConsoleViewModel
+    Private ReadOnly WasDatabaseManager As DatabaseManagerViewModel = EnsembleViewModel.DatabaseManagerViewModel
+    Private ReadOnly UIThreadContext As Threading.SynchronizationContext = Bootstrapper.UIThread_Context
+    Private Key As String
+
+    Public Sub New()
+        Server = New StandInServer(Path.Combine(Folder, "server"))
+        Platform.DataFolder = Path.Combine(Folder, "cache")
+        Platform.Config = New TortenixConfigViewModel With {.DataServerAddress = Server.Address}
+        DataProxy.TortenixBaseProxy.SetWebAccessDefaults(False)
+        ZendevioBaseProxy.SetWebAccessDefaults(Function() Task.FromResult(ZendevioClient), False)
+        Tortenix.Core.BaseProxy.InternetConnection = True
+        Tortenix.Core.BaseProxy.LiveConnection = True
+        ProxyHelper.CustomerAPIKey = ""
+        Bootstrapper.IsDesignMode = False
+        Bootstrapper.RunBackgroundThreads = False
+        Bootstrapper.UIThread_Context = New Threading.SynchronizationContext
+        Bootstrapper.Bind(Of Tortenix.Core.ICommandFactory, Tortenix.Core.WPF.GenericCommand)()
+        Bootstrapper.Bind(Of IViewLoader)(CType(Views.GetTransparentProxy(), IViewLoader))
+        Bootstrapper.PlatformHelper = CType(Platform.GetTransparentProxy(), IPlatformHelper)
+        Assembly.Load("Tortenix.V5").GetType("Tortenix.Startup", True).GetMethod("LoadSettings", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, {ZendevioClient})
+        Bootstrapper.ZendevioAuthentication = New SignIn.ZendevioAuthentication With {
+            .SignInUser = New SignIn.ZendevioClaim With {.ZendevioID = ZendevioID, .Email = "j.hart@riverside.example", .FirstName = "Jo", .Surname = "Hart"}}
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        EnsembleViewModel.DatabaseManagerViewModel?.CloseDatabase()
+        LocalDatabase.CloseLocalDatabase()
+        Server.Dispose()
+        DataProxy.TortenixBaseProxy.DataServerAddress = ""
+        ProxyHelper.CustomerAPIKey = ""
+        DataProxy.TortenixBaseProxy.SetWebAccessDefaults(False)
+        EnsembleViewModel.ConsoleViewModel = WasConsole
+        EnsembleViewModel.DatabaseManagerViewModel = WasDatabaseManager
+        Bootstrapper.PlatformHelper = Nothing
+        Bootstrapper.ZendevioAuthentication = Nothing
+        Bootstrapper.IsDesignMode = WasDesignMode
+        Bootstrapper.RunBackgroundThreads = RanBackgroundThreads
+        Bootstrapper.UIThread_Context = UIThreadContext
+        Try
+            Directory.Delete(Folder, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The directory's user, a customer whose database holds the user (in a group with the rights
+    ''' named, or in none) and a department; then V5 starts on it: sign-in, the database opened, the
+    ''' console, and the first sync up to the menu, whose loop then stops before the user works.
+    ''' </summary>
+    Private Async Function StartAsync(ParamArray Rights As String()) As Task(Of ConsoleViewModel)
+        Stored(Await New ZendevioADProxy().CreateUserAsync(New ZendevioContactModel With {.ZendevioID = ZendevioID, .GivenName = "Jo", .Surname = "Hart"}))
+        Dim Customer As New CustomerModel With {.CustomerID = Guid.NewGuid, .CustomerNo = 300501, .APIKey0 = Guid.NewGuid, .DatabaseMinorVersion = 12}
+        Customer.ContactModel.ContactID = Customer.CustomerID
+        Customer.ContactModel.ContactName = "Riverside Music Service"
+        Stored(Await New ContactProxy().UpdateContactAsync(Customer.ContactModel, True))
+        Stored(Await New CustomerProxy().UpdateCustomerAsync(Customer, True))
+        Stored(Await New CustomerAssociationProxy().UpdateCustomerAssociationAsync(New CustomerAssociationModel With {.CustomerAssociation = Guid.NewGuid, .CustomerID = Customer.CustomerID, .ZendevioID = ZendevioID}, True))
+        Key = Customer.APIKey0.ToString.ToUpper
+        Dim User As New UserModel With {.UserID = Guid.NewGuid, .LicenceAllocated = True}
+        User.ContactModel.ContactID = User.UserID
+        User.ContactModel.FirstName = "Jo"
+        User.ContactModel.LastName = "Hart"
+        User.ContactModel.Email = "j.hart@riverside.example"
+        User.ContactModel.ZendevioContactID = ZendevioID
+        Stored(Await New ContactProxy(Key).UpdateContactAsync(User.ContactModel))
+        Stored(Await New UserProxy(Key).UpdateUserAsync(User))
+        If Rights.Length > 0 Then
+            Dim Group = Guid.NewGuid
+            Stored(Await New UserRightProxy(Key).UpdateUserRightAsync(New UserRightModel With {.UserID = User.UserID, .UserGroup = Group}))
+            For Each FunctionKey In Rights
+                Stored(Await New UserGroupRightProxy(Key).UpdateUserGroupRightAsync(New UserGroupRightModel With {.UserGroupRight = Guid.NewGuid, .UserGroup = Group, .FunctionKey = FunctionKey, .ReadAccess = True, .WriteAccess = True}))
+            Next
+        End If
+        Stored(Await New ConfigurationProxy(Key).UpdateConfigurationAsync(New ConfigurationModel With {.BusinessName = "Riverside Ltd", .UseDepartment = True, .FromEmail = "office@riverside.example"}))
+        Stored(Await New DepartmentProxy(Key).UpdateDepartmentAsync(New DepartmentModel With {.DepartmentDsc = "Strings"}))
+        ' What a new event takes its defaults from: a centre, a service type, a ledger code and a VAT code.
+        Dim Centre As New CentreModel With {.CentreID = Guid.NewGuid}
+        Centre.ContactModel.ContactID = Centre.CentreID
+        Centre.ContactModel.ContactName = "Riverside Centre"
+        Stored(Await New ContactProxy(Key).UpdateContactAsync(Centre.ContactModel))
+        Stored(Await New CentreProxy(Key).UpdateCentreAsync(Centre))
+        Stored(Await New ServiceTypeProxy(Key).UpdateServiceTypeAsync(New ServiceTypeModel With {.ServiceTypeDsc = "Concerts", .ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Events, .FromEmail = "concerts@riverside.example"}))
+        Stored(Await New LedgerCodeProxy(Key).UpdateLedgerCodeAsync(New LedgerCodeModel With {.LedgerCode = Guid.NewGuid, .LedgerCodeDsc = "Events"}))
+        Stored(Await New VATCodeProxy(Key).UpdateVATCodeAsync(New VATCodeModel With {.VATCode = Guid.NewGuid, .VATCodeDsc = "Zero"}))
+
+        Dim Manager As New DatabaseManagerViewModel
+        EnsembleViewModel.DatabaseManagerViewModel = Manager
+        EnsembleViewModel.ConsoleViewModel = New ConsoleViewModel
+        Dim Console = EnsembleViewModel.ConsoleViewModel
+        Stored(Await Manager.InitialiseDatabaseManagerViewModel())
+        Manager.SelectedDataConnection = Manager.DatabaseConnections(0)
+        Dim Opened = Await Manager.ValidateDataConnection()
+        Assert.True(Opened.Success, Opened.ErrorContext?.Message)
+        Stored(Await Console.InitialiseConsoleViewModel())
+        Dim Built As New TaskCompletionSource(Of Boolean)
+        AddHandler Console.PropertyChanged, Sub(Sender, e) If e.PropertyName = "HamburgerMenuItems" Then Built.TrySetResult(True)
+        Dim Syncing = Manager.ManageDatabaseSyncAsync()
+        Assert.True(Await Task.WhenAny(Built.Task, Syncing, Task.Delay(TimeSpan.FromSeconds(90))) Is Built.Task, "The menu was not built: " & String.Join("; ", Platform.Errors))
+        Manager.AbortWorkerProcesses = True
+        Await Syncing
+        Return Console
+    End Function
+
+    Private Shared Sub Stored(Reply As ServerReplyContext)
+        Assert.True(Reply.Success, Reply.ErrorContext?.Message)
+    End Sub
+
+    Private Async Function WaitUntilAsync(Condition As Func(Of Boolean), What As String) As Task
+        Dim Until = Date.Now.AddSeconds(30)
+        While Not Condition()
+            If Date.Now > Until Then Assert.Fail("Waited in vain for " & What & ": " & String.Join("; ", Platform.Errors))
+            Await Task.Delay(50)
+        End While
+    End Function
+
+    ''' <summary>The menu's heading, then its entry; the entry's list once loaded.</summary>
+    Private Async Function OpenAsync(Console As ConsoleViewModel, Heading As String, Entry As String) As Task(Of LKBaseViewModelCollection)
+        Console.MenuBarButtonCommand.Execute(Heading)
+        Console.MenuBarButtonCommand.Execute(Entry)
+        Await WaitUntilAsync(Function() Console.DisplayMode = ConsoleViewModel.DisplayModeEnum.RecordCardDataDisplay, "the " & Entry & " list")
+        Return Console.CollectionDisplayContainerViewModel.LKViewModelCollection
+    End Function
+
+    <Fact>
+    Public Async Function DepartmentIsDeletedWithTheToolbar() As Task
+        Dim Console = Await StartAsync("Department")
+        Dim List = CType(Await OpenAsync(Console, "Setup", "Department"), LKDepartmentViewModelCollection)
+        Dim Row = Assert.Single(List.vmLK)
+        List.CurrentLKModel = Row
+        Dim Container = Console.CollectionDisplayContainerViewModel
+        Await WaitUntilAsync(Function() TryCast(Container.RecordCardViewModel, DepartmentViewModel)?.ItemModel?.DepartmentDsc = "Strings", "the department card")
+        Dim Card = CType(Container.RecordCardViewModel, DepartmentViewModel)
+
+        Card.MenuBarButtonCommand.Execute("DeleteRecord")
+
+        Await WaitUntilAsync(Function() Platform.Questions.Count > 0, "the question")
+        Assert.StartsWith("Delete Record: ", Assert.Single(Platform.Questions))
+        Await WaitUntilAsync(Function() Not Card.Modified, "the delete")
+        Dim Read = Await New DepartmentProxy(Key).GetDepartmentAsync(Row.ID)
+        Assert.Null(Read.Model)
+        Assert.Empty(Platform.Errors)
+    End Function
+
+    <Fact>
+    Public Async Function EventIsAddedAndItsMailStored() As Task
+        Dim Console = Await StartAsync("Event")
+        Await OpenAsync(Console, "Events", "Event")
+        Dim Card = CType(Console.CollectionDisplayContainerViewModel.RecordCardViewModel, EventViewModel)
+
+        Card.MenuBarButtonCommand.Execute("AddRecord")
+        Await WaitUntilAsync(Function() Card.ItemModel IsNot Nothing AndAlso Card.ItemModel.IsAdded, "the new event")
+        Card.EventDsc = "Summer Concert"
+        Card.MenuBarButtonCommand.Execute("SaveRecord")
+        Await WaitUntilAsync(Function() Not Card.Modified, "the save")
+        Assert.Empty(Platform.Errors)
+
+        Card.MenuBarButtonCommand.Execute("SendMail")
+        Await WaitUntilAsync(Function() Views.Mail IsNot Nothing, "the mail")
+        ' The mail window: from the service type's address; the user writes it and sends it.
+        Dim Mail = Views.Mail
+        Assert.Equal("concerts@riverside.example", Mail.FromEmail)
+        Dim Closed As Boolean
+        Mail.CloseAction = Sub() Closed = True
+        Mail.Subject = "Summer Concert"
+        Mail.HTMLBody = "<p>Doors open at seven.</p>"
+        Mail.GenericCommand.Execute("Send")
+        Await WaitUntilAsync(Function() Closed, "the mail sent")
+        Dim Stored = Await New ContactActivityProxy(Key).GetContactActivityByUserIDAsync(EnsembleViewModel.CurrentUser.UserID, 0)
+        Assert.True(Stored.Success, Stored.ErrorContext?.Message)
+        Assert.Equal("Summer Concert", Assert.Single(Stored.ModelList).Subject)
+        Assert.Empty(Platform.Errors)
+    End Function
+
+    <Fact>
+    Public Async Function PortalParametersCardOpensInTheManagersRegistration() As Task
+        Await StartAsync("Department")
+        Dim Manager = EnsembleViewModel.DatabaseManagerViewModel
+
+        Manager.MenuBarButtonCommand.Execute("New")
+        Manager.MenuBarButtonCommand.Execute("RegisterIndividual")
+        Assert.Equal(DatabaseManagerViewModel.DisplayModeEnum.RegisterContact, Manager.DisplayMode)
+        Assert.Equal("Hart", Manager.Register_ContactViewModel.LastName)
+        Manager.MenuBarButtonCommand.Execute("RegisterNext")
+
+        Assert.Equal(DatabaseManagerViewModel.DisplayModeEnum.RegisterParameters, Manager.DisplayMode)
+        Dim Portal = Manager.Register_ParameterPortalViewModel
+        Assert.Equal(Tortenix.Xperios.Core.TortenixCoreEnums.ViewModeEnum.Create, Portal.ViewMode)
+        Assert.Empty(Platform.Errors)
+    End Function
+
+    <Fact>
+    Public Async Function ConsoleCountsTheUsersWithdrawalRequestsAndLogsErrors() As Task
+        Dim Console = Await StartAsync("Event")
+        Dim UserID = EnsembleViewModel.CurrentUser.UserID
+        ' A pupil asks to leave an audition of a service type that the user manages.
+        Dim Concerts As New ServiceTypeModel With {.ServiceTypeDsc = "Concerts", .ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Events, .Manager = UserID}
+        Stored(Await New ServiceTypeProxy(Key).UpdateServiceTypeAsync(Concerts))
+        Dim Audition As New Tortenix.Xperios.Models.AuditionModel With {.AuditionDsc = "Orchestra Audition", .ServiceType = Concerts.ServiceType}
+        Stored(Await New AuditionProxy(Key).UpdateAuditionAsync(Audition))
+        Dim Pupil As New PupilModel
+        Pupil.ContactModel.ContactID = Pupil.PupilID
+        Pupil.ContactModel.FirstName = "Sam"
+        Pupil.ContactModel.LastName = "Reed"
+        Stored(Await New ContactProxy(Key).UpdateContactAsync(Pupil.ContactModel))
+        Stored(Await New PupilProxy(Key).UpdatePupilAsync(Pupil))
+        Stored(Await New AuditionApplicantProxy(Key).UpdateAuditionApplicantAsync(New AuditionApplicantModel With {
+            .Audition = Audition.Audition, .PupilID = Pupil.PupilID, .LeaveRequestDate = New Date(2026, 6, 1), .LeaveRequestInfo = "Moving away"}))
+
+        ' The console's task loop counts it.
+        EnsembleViewModel.DatabaseManagerViewModel.ManageTasksAsync()
+        Dim Withdrawals = EnsembleViewModel.TasksViewModel.CommonTaskViewModelCollectionList.Single(Function(x) x.TaskType = "WithdrawalRequest")
+        Await WaitUntilAsync(Function() Withdrawals.TaskCount = 1, "the task count")
+        EnsembleViewModel.DatabaseManagerViewModel.AbortWorkerProcesses = True
+        Dim Request = Assert.Single(Withdrawals.CommonTaskViewModelList)
+        Assert.Equal("Sam Reed", Request.Label)
+        Assert.Equal("Orchestra Audition 01-Jun-26 Moving away", Request.Description)
+
+        ' An error the program logs is stored on the user.
+        EnsembleViewModel.LogError("The diary could not be read", "LoadDiary", "")
+        Dim Logged As List(Of ErrorLogModel) = Nothing
+        Await WaitUntilAsync(Function()
+                                 Logged = New ErrorLogProxy(Key).GetErrorLogByUserIDAsync(UserID).Result.ModelList
+                                 Return Logged IsNot Nothing AndAlso Logged.Count > 0
+                             End Function, "the error log")
+        Assert.Equal("The diary could not be read", Assert.Single(Logged).Message)
+        Assert.Empty(Platform.Errors)
+    End Function
+
+    ''' <summary>
+    ''' The platform's calls (026's WPF PlatformHelper in the program): V5's settings, the data
+    ''' folder, UI calls run at once, questions answered Yes and kept, error messages kept.
+    ''' </summary>
+    Private Class TestPlatform
+        Inherits RealProxy
+
+        Public DataFolder As String
+        Public Config As TortenixConfigViewModel
+        Public ReadOnly Errors As New List(Of String)
+        Public ReadOnly Questions As New List(Of String)
+
+        Public Sub New()
+            MyBase.New(GetType(IPlatformHelper))
+        End Sub
+
+        Public Overrides Function Invoke(Message As IMessage) As IMessage
+            Dim Method = CType(Message, IMethodCallMessage)
+            Dim Result As Object = Nothing
+            Select Case Method.MethodName
+                Case "get_TortenixConfigViewModel"
+                    Result = Config
+                Case NameOf(IPlatformHelper.ApplicationDataFolder)
+                    Result = DataFolder
+                Case NameOf(IPlatformHelper.InvokeUI)
+                    CType(Method.Args(0), Action).Invoke()
+                Case NameOf(IPlatformHelper.Question)
+                    Questions.Add(Method.Args(0) & ": " & Method.Args(1))
+                    Result = If(Method.ArgCount = 3, CObj(1), True)
+                Case NameOf(IPlatformHelper.DisplayErrorMessage)
+                    Errors.Add(Method.Args(0) & ": " & If(TryCast(Method.Args(1), IErrorContext)?.Message, If(TryCast(Method.Args(1), Exception)?.Message, Method.Args(1))))
+                Case NameOf(IPlatformHelper.DisplayMessage)
+                    Errors.Add(Method.Args(0) & ": " & Method.Args(1))
+                Case "LoadConfig"
+                Case Else
+                    Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
+            End Select
+            Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' V5's ViewLoader (050) makes WPF views: these stand in for the menu's lists and cards; the
+    ''' mail a card prepares is kept.
+    ''' </summary>
+    Private Class TestViews
+        Inherits RealProxy
+
+        Public Mail As MailViewModel
+
+        Public Sub New()
+            MyBase.New(GetType(IViewLoader))
+        End Sub
+
+        Public Overrides Function Invoke(Message As IMessage) As IMessage
+            Dim Method = CType(Message, IMethodCallMessage)
+            If Method.MethodName = NameOf(IViewLoader.SendMail) Then Mail = CType(Method.Args(0), MailViewModel)
+            Dim Result As Object = If(Method.MethodName.StartsWith("GetMenuItem"), New V5DataServerTests.View, Nothing)
+            Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
+        End Function
+    End Class
+
+End Class
