@@ -257,6 +257,96 @@ Public Class V5JobsTests
     End Function
 
     ''' <summary>
+    ''' V5's views that the program asks 050's ViewLoader for by name ("Tortenix.WPF." and the name): the
+    ''' five cards that merge "/Themes/TortenixTheme_TabControl.xaml", which WPF reads from the application's
+    ''' own assembly (Tortenix.V5.exe), and the six dialogs, each with the view model its caller hands it.
+    ''' WPF can't load them here, so each XAML file is read as XML: every dictionary it merges stands, every
+    ''' resource key it names stands in it, what it merges or the themes 026's StyleManager loads, and
+    ''' every binding path stands on its view model (in an item template, on the items of the list it shows).
+    ''' </summary>
+    <Fact>
+    Public Sub V5ViewsResolveTheirResourcesAndBindings()
+        Dim Root = Path.GetDirectoryName(GetType(V5JobsTests).Assembly.Location)
+        Do Until File.Exists(Path.Combine(Root, "Tortenix.slnx"))
+            Root = Path.GetDirectoryName(Root)
+        Loop
+        Dim Views = Path.Combine(Root, "050_TortenixWPF", "src")
+        Dim Themes = Path.Combine(Root, "026_TortenixCoreWPF", "src", "Themes")
+        Dim ThemeKeys = KeysOf(Path.Combine(Themes, "Tortenix.xaml"), Root)
+        ThemeKeys.UnionWith(Directory.GetFiles(Themes, "Tortenix?*.xaml").Select(Function(f) KeysOf(f, Root)).Aggregate(Function(a, b) New HashSet(Of String)(a.Intersect(b))))
+        Dim Dialogs As New Dictionary(Of String, Type) From {
+            {"ucContactActivity", GetType(ContactActivityItemViewModel)}, {"ucFinishPupil", GetType(PostTransactionViewModel)},
+            {"ucPostDLCredit", GetType(PostTransactionViewModel)}, {"ucPostDLReceipt", GetType(PostTransactionViewModel)},
+            {"ucPostDLRefund", GetType(PostTransactionViewModel)}, {"winAddPupilToActivity", GetType(AddPupilToActivityViewModel)}}
+        Dim Missing As New List(Of String)
+        For Each Name In {"ResourceGroupView", "ResourceLocationView", "ResourceView", "SchoolCategoryView", "SchoolTypeView"}.Concat(Dialogs.Keys)
+            Dim Doc As New Xml.XmlDocument
+            Doc.Load(Path.Combine(Views, Name & ".xaml"))
+            Assert.Equal(Name, Doc.DocumentElement.GetAttribute("Class", XamlNs))
+            Dim Keys = KeysOf(Path.Combine(Views, Name & ".xaml"), Root)
+            For Each Element As Xml.XmlElement In Doc.SelectNodes("//*")
+                For Each Attribute As Xml.XmlAttribute In Element.Attributes
+                    If Attribute.LocalName = "Source" AndAlso Element.LocalName = "ResourceDictionary" AndAlso Not File.Exists(Resolve(Attribute.Value, Root)) Then Missing.Add($"{Name}: {Attribute.Value}")
+                    For Each Used As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(Attribute.Value, "(?:Static|Dynamic)Resource\s+(\w+)")
+                        If Not Keys.Contains(Used.Groups(1).Value) AndAlso Not ThemeKeys.Contains(Used.Groups(1).Value) Then Missing.Add($"{Name}: key {Used.Groups(1).Value}")
+                    Next
+                    Dim Bound = Text.RegularExpressions.Regex.Match(Attribute.Value, "^\{Binding (?:Path=)?([\w.]+)")
+                    If Not Dialogs.ContainsKey(Name) OrElse Not Bound.Success Then Continue For
+                    Dim BindingPath = Bound.Groups(1).Value
+                    Dim Source = Dialogs(Name)
+                    If Attribute.Value.Contains("RelativeSource") Then
+                        BindingPath = BindingPath.Substring("DataContext.".Length)
+                    ElseIf Element.SelectSingleNode("ancestor::*[local-name()='DataTemplate']") IsNot Nothing Then
+                        ' In an item template the items are the source: the elements of the list its ItemsControl shows.
+                        Dim List = CType(Element.SelectSingleNode("ancestor::*[@ItemsSource][1]"), Xml.XmlElement)
+                        Source = ElementType(PropertyType(Source, Text.RegularExpressions.Regex.Match(List.GetAttribute("ItemsSource"), "\{Binding ([\w.]+)").Groups(1).Value))
+                    End If
+                    If PropertyType(Source, BindingPath) Is Nothing Then Missing.Add($"{Name}: {Attribute.Value}")
+                Next
+            Next
+        Next
+        Assert.True(Missing.Count = 0, "Not resolved: " & String.Join(", ", Missing))
+    End Sub
+
+    Private Const XamlNs As String = "http://schemas.microsoft.com/winfx/2006/xaml"
+
+    ''' <summary>
+    ''' The file a resource address names: "/Tortenix.Core.WPF;component/Path" in 026, "/Path" in the
+    ''' application's own project, V5's exe (025_Tortenix/v5).
+    ''' </summary>
+    Private Shared Function Resolve(Source As String, Root As String) As String
+        Dim Component = Text.RegularExpressions.Regex.Match(Source, "^/Tortenix\.Core\.WPF;component(/.+)$")
+        If Component.Success Then Return Path.Combine(Root, "026_TortenixCoreWPF", "src") & Component.Groups(1).Value
+        Return Path.Combine(Root, "025_Tortenix", "v5") & Source
+    End Function
+
+    ''' <summary>The x:Key of every element of a XAML file and of the dictionaries it merges.</summary>
+    Private Shared Function KeysOf(XamlFile As String, Root As String) As HashSet(Of String)
+        Dim Doc As New Xml.XmlDocument
+        Doc.Load(XamlFile)
+        Dim Keys As New HashSet(Of String)
+        For Each Element As Xml.XmlElement In Doc.SelectNodes("//*")
+            If Element.HasAttribute("Key", XamlNs) Then Keys.Add(Element.GetAttribute("Key", XamlNs))
+            If Element.LocalName = "ResourceDictionary" AndAlso Element.HasAttribute("Source") AndAlso File.Exists(Resolve(Element.GetAttribute("Source"), Root)) Then Keys.UnionWith(KeysOf(Resolve(Element.GetAttribute("Source"), Root), Root))
+        Next
+        Return Keys
+    End Function
+
+    ''' <summary>The type a binding path ends on (an interface's inherited members too); Nothing where it breaks.</summary>
+    Private Shared Function PropertyType(Source As Type, BindingPath As String) As Type
+        For Each Name In BindingPath.Split("."c)
+            If Source Is Nothing Then Return Nothing
+            Dim Found = Source.GetProperties().Concat(Source.GetInterfaces().SelectMany(Function(i) i.GetProperties())).FirstOrDefault(Function(p) p.Name = Name)
+            Source = Found?.PropertyType
+        Next
+        Return Source
+    End Function
+
+    Private Shared Function ElementType(List As Type) As Type
+        Return List?.GetInterfaces().Concat({List}).FirstOrDefault(Function(i) i.IsGenericType AndAlso i.GetGenericTypeDefinition() Is GetType(IEnumerable(Of )))?.GetGenericArguments()(0)
+    End Function
+
+    ''' <summary>
     ''' The platform's calls (026's WPF PlatformHelper in the program): V5's settings, the data
     ''' folder, UI calls run at once, questions answered Yes and kept, error messages kept.
     ''' </summary>
