@@ -81,9 +81,13 @@ Partial Public Class LKErrorLogViewModelCollection
     End Sub
 
     Public Sub SetSelected(Index As Integer)
-        ' Index -1 picks the first shown, non-archived item; any other index is a position in the
-        ' filtered list.
-        If Index = -1 Then CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault Else CurrentLKModel = vmFilteredLK(Index)
+        If Index = -1 Then
+            ' An index of -1 selects the first shown, non-archived item. Any other index is a position
+            ' in the filtered view, and an out-of-range index gives Nothing.
+            CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem AndAlso Not x.Archive).FirstOrDefault
+        Else
+            CurrentLKModel = vmFilteredLK.ElementAtOrDefault(Index)
+        End If
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
