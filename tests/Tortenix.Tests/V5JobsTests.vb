@@ -96,7 +96,7 @@ Public Class V5JobsTests
         Stored(Await New UserProxy(Key).UpdateUserAsync(User))
         If Rights.Length > 0 Then
             Dim Group = Guid.NewGuid
-            Stored(Await New UserRightProxy(Key).UpdateUserRightAsync(New UserRightModel With {.UserID = User.UserID, .UserGroup = Group}))
+            Stored(Await New Tortenix.Xperios.DataProxy.UserRightProxy(Key).UpdateUserRightModelAsync(New Tortenix.Xperios.Models.UserRightModel With {.UserID = User.UserID, .UserGroup = Group}))
             For Each FunctionKey In Rights
                 Stored(Await New UserGroupRightProxy(Key).UpdateUserGroupRightAsync(New UserGroupRightModel With {.UserGroupRight = Guid.NewGuid, .UserGroup = Group, .FunctionKey = FunctionKey, .ReadAccess = True, .WriteAccess = True}))
             Next
@@ -178,7 +178,8 @@ Public Class V5JobsTests
         Dim Card = CType(Console.CollectionDisplayContainerViewModel.RecordCardViewModel, EventViewModel)
 
         Card.MenuBarButtonCommand.Execute("AddRecord")
-        Await WaitUntilAsync(Function() Card.ItemModel IsNot Nothing AndAlso Card.ItemModel.IsAdded, "the new event")
+        ' The new event shows its service type once the card's lists are in (they load in the background).
+        Await WaitUntilAsync(Function() Card.ItemModel IsNot Nothing AndAlso Card.ItemModel.IsAdded AndAlso Card.ServiceType_ServiceTypeCategory = 2, "the new event")
         Card.EventDsc = "Summer Concert"
         Card.MenuBarButtonCommand.Execute("SaveRecord")
         Await WaitUntilAsync(Function() Not Card.Modified, "the save")
