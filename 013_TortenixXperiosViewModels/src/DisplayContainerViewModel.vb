@@ -286,6 +286,8 @@ Public Class DisplayContainerViewModel
         End If
         Dim NewRcViewModel As IRecordCardBaseViewModel = MenuItem.CreateViewModelInstance
         NewRcViewModel.SetDisplayContainerViewModel(Me)
+        ' The card is its own root, as the console's first card and a popped-out one are (its parts are made only then).
+        NewRcViewModel.SetRootViewModel(NewRcViewModel)
         FlyinPanel = Nothing
         FlyinPanelShow = False
         ' The session is restarted under the same MenuItemKey, so the new record card starts a
@@ -300,6 +302,8 @@ Public Class DisplayContainerViewModel
         If LKViewModelCollection?.CurrentLKModel IsNot Nothing OrElse MenuItem.ItemType <> MenuCommandType.SingleRecordCard Then
             ' We need to load the control at this point
             Dim Response As ServerReplyContext = Await NewRcViewModel.LoadSelectedRecordCardAsync
+            ' Then its parts (a contact's role cards, lists and toolbars) load for the record read.
+            If Response.Success Then Response = Await NewRcViewModel.InitialiseDataloadAsync()
             CType(MainDisplayPanel.View, IDisplayPanelChild).SetDataContext(NewRcViewModel)
             NewRcViewModel.ToolbarCoordinator.RefreshToolbarInline()
             ' The RC_Container is driven from the value returned from this property so we need to refresh the property so that the

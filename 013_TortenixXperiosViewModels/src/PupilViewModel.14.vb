@@ -105,7 +105,7 @@ Partial Public Class PupilViewModel
                     ' AvailableSchoolYearsLK leaves the selection as Nothing.
                     SchoolYearOffset = 0
                     Dim DOBSchoolYear As Integer = SchoolYear
-                    SchoolYear_SchoolYearLK = AvailableSchoolYearsLK.Where(Function(x) x.Value = DOBSchoolYear).FirstOrDefault
+                    SchoolYear_SchoolYearLK = AvailableSchoolYearsLK.Where(Function(x) x.Key = DOBSchoolYear).FirstOrDefault
                     ' A school year of -9 is copied into the offset as -9. Any other year leaves
                     ' the offset at 0.
                     If DOBSchoolYear = -9 Then
