@@ -18,7 +18,6 @@ Imports Xunit
 Public Class ContactLedgerTests
     Inherits XperiosStandInTests
 
-    Private ReadOnly Answers As New AnsweringPlatform
     Private ReadOnly Console As ConsoleViewModel
 
     Public Sub New()
@@ -26,7 +25,6 @@ Public Class ContactLedgerTests
         Bootstrapper.Bind(Of Tortenix.Core.ICommandFactory)(New TestCommands)
         Bootstrapper.Bind(Of Tortenix.Xperios.Core.ICommandFactory)(New TestCommands)
         Bootstrapper.Bind(Of IViewLoader)(CType(New TestViews().GetTransparentProxy(), IViewLoader))
-        Bootstrapper.PlatformHelper = CType(Answers.GetTransparentProxy(), IPlatformHelper)
         XperiosViewModel.CurrentConfiguration.NoOfTerms = 3
         Console = CType(XperiosViewModel.ConsoleViewModel, ConsoleViewModel)
     End Sub
@@ -86,7 +84,7 @@ Public Class ContactLedgerTests
         ' under Mono once other tests have loaded WPF types; the menu is built before it.
         Await Console.InitialiseConsoleViewModelAsync()
         Assert.NotNull(Console.HamburgerMenuItems)
-        Answers.Clear()
+        Platform.Clear()
     End Function
 
     ''' <summary>
@@ -98,7 +96,7 @@ Public Class ContactLedgerTests
         Press("Contacts")
         Press("Contact")
         Dim List = TryCast(Console.DisplayContainerViewModel.LKViewModelCollection, LKContactViewModelCollection)
-        Assert.True(List IsNot Nothing, "The contact list was not shown: " & Answers.Shown)
+        Assert.True(List IsNot Nothing, "The contact list was not shown: " & String.Join(" | ", Platform.Errors))
         ' The name typed into the list's filter; its view reads the filtered rows, which load them.
         List.LKFilter = Contact.ContactName
         Await UntilAsync(Function() If(List.VMFilteredLK?.Any(Function(x) x.ID = Contact.ContactID), False), "The contact list did not load")
@@ -110,14 +108,14 @@ Public Class ContactLedgerTests
     End Function
 
     Private Async Function ChooseDebtorTabAsync(Card As ContactViewModel, Tab As DebtorViewModel.TabIndexEnum) As Task(Of ContactLedgerViewModelCollection)
-        Await TabChoice.ChooseDebtorTabAsync(Card, Tab, Function() Answers.Shown)
+        Await TabChoice.ChooseDebtorTabAsync(Card, Tab, Function() String.Join(" | ", Platform.Errors))
         Return Card.ContactLedgerViewModelCollection
     End Function
 
     Private Async Function UntilAsync(Condition As Func(Of Boolean), Message As String) As Task
         Dim Deadline = Date.Now.AddSeconds(60)
         Do Until Condition()
-            Assert.True(Date.Now < Deadline, Message & ": " & Answers.Shown)
+            Assert.True(Date.Now < Deadline, Message & ": " & String.Join(" | ", Platform.Errors))
             Await Task.Delay(50)
         Loop
     End Function
@@ -158,7 +156,7 @@ Public Class ContactLedgerTests
         Next
         Assert.Equal(50D, Invoices.Single(Function(x) x.TransID = Autumn.TransID).Payments)
         Assert.Equal(0D, Invoices.Single(Function(x) x.TransID = Spring.TransID).Payments)
-        Assert.Equal("", Answers.Shown)
+        Assert.Equal("", String.Join(" | ", Platform.Errors))
     End Function
 
     ''' <summary>
@@ -217,7 +215,7 @@ Public Class ContactLedgerTests
             Assert.Equal("Summer course", Read.Model.InvoiceHeading)
             Assert.Equal({("Books", 15D), ("Tuition", 60D)}, Read.Model.DLInvoiceLineModels.Select(Function(x) (x.Narrative, x.Cost)).OrderBy(Function(x) x.Item1).ToArray())
         End Using
-        Assert.Equal("", Answers.Shown)
+        Assert.Equal("", String.Join(" | ", Platform.Errors))
     End Function
 
     <Fact>
@@ -225,9 +223,9 @@ Public Class ContactLedgerTests
         Dim Opened = Await OpenPostInvoiceAsync()
         Opened.Dialog.PostDLInvoiceViewModel.TransValue = 75
         Opened.Dialog.SaveAction.Invoke()
-        Await UntilAsync(Function() Answers.Shown <> "", "The missing heading was not reported")
+        Await UntilAsync(Function() String.Join(" | ", Platform.Errors) <> "", "The missing heading was not reported")
 
-        Assert.Equal("Post Invoice: Please enter an Invoice Heading", Answers.Shown)
+        Assert.Equal("Post Invoice: Please enter an Invoice Heading", String.Join(" | ", Platform.Errors))
         Assert.True(Console.DisplayContainerViewModel.FlyinPanelShow)
         Using Proxy As New DLInvoiceProxy
             Assert.Single((Await Proxy.GetDLInvoiceModelListByDebtorAsync(Opened.Debtor.ContactID, 0)).ModelList)
@@ -262,7 +260,7 @@ Public Class ContactLedgerTests
             Assert.Equal(Stored.Debtor.ContactID, Mail.ContactID)
             Assert.Equal("payer@example.org", Mail.ToAddress)
         End Using
-        Assert.Equal("", Answers.Shown)
+        Assert.Equal("", String.Join(" | ", Platform.Errors))
     End Function
 
     ''' <summary>
@@ -325,53 +323,8 @@ Public Class ContactLedgerTests
             Read = Await Proxy.GetDLRefundModelAsync(Refunds(1).TransID, 0)
             Assert.Equal("R", Read.Model.Status)
         End Using
-        Assert.Equal("", Answers.Shown)
+        Assert.Equal("", String.Join(" | ", Platform.Errors))
     End Function
-
-    ''' <summary>
-    ''' The platform's UI calls (030's PlatformHelper in the program): error messages are kept,
-    ''' plain messages pass, questions are answered Yes and UI work runs at once.
-    ''' </summary>
-    Private Class AnsweringPlatform
-        Inherits RealProxy
-
-        Private ReadOnly Errors As New Concurrent.ConcurrentQueue(Of String)
-
-        Public Sub New()
-            MyBase.New(GetType(IPlatformHelper))
-        End Sub
-
-        Public ReadOnly Property Shown As String
-            Get
-                Return String.Join(" | ", Errors)
-            End Get
-        End Property
-
-        Public Sub Clear()
-            Dim Message As String = Nothing
-            While Errors.TryDequeue(Message)
-            End While
-        End Sub
-
-        Public Overrides Function Invoke(Message As IMessage) As IMessage
-            Dim Method = CType(Message, IMethodCallMessage)
-            Dim Result As Object = Nothing
-            Select Case Method.MethodName
-                Case NameOf(IPlatformHelper.DisplayErrorMessage)
-                    Errors.Enqueue(Method.Args(0) & ": " & If(TryCast(Method.Args(1), IErrorContext)?.Message, If(TryCast(Method.Args(1), Exception)?.Message, Method.Args(1))))
-                Case NameOf(IPlatformHelper.DisplayMessage)
-                Case NameOf(IPlatformHelper.InvokeUI)
-                    CType(Method.Args(0), Action).Invoke()
-                Case NameOf(IPlatformHelper.Question)
-                    Result = If(Method.ArgCount = 2, CObj(True), CObj(1))
-                Case NameOf(IPlatformHelper.QuestionAsync)
-                    Result = If(Method.ArgCount = 2, CObj(Task.FromResult(True)), CObj(Task.FromResult(1)))
-                Case Else
-                    Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
-            End Select
-            Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
-        End Function
-    End Class
 
     ''' <summary>
     ''' The views (030's ViewLoader in the program): each is a stand-in that takes its data context
@@ -392,21 +345,6 @@ Public Class ContactLedgerTests
                 If Method.ArgCount = 2 Then Result.DataContext = Method.Args(1)
             End If
             Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
-        End Function
-    End Class
-
-    ''' <summary>
-    ''' The command factory (030's GenericCommand in the program): a command is its action.
-    ''' </summary>
-    Private Class TestCommands
-        Implements Tortenix.Core.ICommandFactory, Tortenix.Xperios.Core.ICommandFactory
-
-        Public Function CreateCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements Tortenix.Core.ICommandFactory.CreateCommandInstance, Tortenix.Xperios.Core.ICommandFactory.CreateCommandInstance
-            Return action
-        End Function
-
-        Public Function CreateTextChangedCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements Tortenix.Core.ICommandFactory.CreateTextChangedCommandInstance, Tortenix.Xperios.Core.ICommandFactory.CreateTextChangedCommandInstance
-            Return action
         End Function
     End Class
 

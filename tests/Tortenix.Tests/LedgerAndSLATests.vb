@@ -307,19 +307,4 @@ Public Class LedgerAndSLATests
         End Function
     End Class
 
-    ''' <summary>
-    ''' The command factory (030's GenericCommand in the program): a command is its action.
-    ''' </summary>
-    Private Class TestCommands
-        Implements Tortenix.Core.ICommandFactory, Tortenix.Xperios.Core.ICommandFactory
-
-        Public Function CreateCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements Tortenix.Core.ICommandFactory.CreateCommandInstance, Tortenix.Xperios.Core.ICommandFactory.CreateCommandInstance
-            Return action
-        End Function
-
-        Public Function CreateTextChangedCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements Tortenix.Core.ICommandFactory.CreateTextChangedCommandInstance, Tortenix.Xperios.Core.ICommandFactory.CreateTextChangedCommandInstance
-            Return action
-        End Function
-    End Class
-
 End Class

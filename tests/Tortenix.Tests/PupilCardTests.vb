@@ -30,9 +30,9 @@ Public Class PupilCardTests
         Answers.DataFolder = Path.Combine(Folder, "cache")
         Directory.CreateDirectory(Answers.DataFolder)
         Bootstrapper.PlatformHelper = CType(Answers.GetTransparentProxy(), IPlatformHelper)
-        Bootstrapper.Bind(Of Tortenix.Core.ICommandFactory)(New Commands)
-        Bootstrapper.Bind(Of Tortenix.Xperios.Core.ICommandFactory)(New Commands)
-        Bootstrapper.Bind(Of IViewLoader)(CType(New Views().GetTransparentProxy(), IViewLoader))
+        Bootstrapper.Bind(Of Tortenix.Core.ICommandFactory)(New TestCommands)
+        Bootstrapper.Bind(Of Tortenix.Xperios.Core.ICommandFactory)(New TestCommands)
+        Bootstrapper.Bind(Of IViewLoader)(CType(New MenuItemViews().GetTransparentProxy(), IViewLoader))
         Bootstrapper.ZendevioAuthentication = New SignIn.ZendevioAuthentication With {
             .SignInUser = New SignIn.ZendevioClaim With {.ZendevioID = ZendevioID, .Email = "j.hale@birch.example", .FirstName = "Jo", .Surname = "Hale", .ZendevioRole = "User"}}
         XperiosViewModel.CurrentCustomerModel = Nothing
@@ -196,33 +196,6 @@ Public Class PupilCardTests
             Dim Method = CType(Message, IMethodCallMessage)
             If Method.MethodName = NameOf(IPlatformHelper.ApplicationDataFolder) Then Return New ReturnMessage(DataFolder, Nothing, 0, Method.LogicalCallContext, Method)
             Return MyBase.Invoke(Message)
-        End Function
-    End Class
-
-    ''' <summary>The views (030's ViewLoader in the program): each a stand-in that takes its data context.</summary>
-    Private Class Views
-        Inherits RealProxy
-
-        Public Sub New()
-            MyBase.New(GetType(IViewLoader))
-        End Sub
-
-        Public Overrides Function Invoke(Message As IMessage) As IMessage
-            Dim Method = CType(Message, IMethodCallMessage)
-            Return New ReturnMessage(If(Method.MethodName.StartsWith("GetMenuItem"), New XperiosConsoleTests.TestView, Nothing), Nothing, 0, Method.LogicalCallContext, Method)
-        End Function
-    End Class
-
-    ''' <summary>The command factory (030's GenericCommand in the program): a command is its action.</summary>
-    Private Class Commands
-        Implements Tortenix.Core.ICommandFactory, Tortenix.Xperios.Core.ICommandFactory
-
-        Public Function CreateCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements Tortenix.Core.ICommandFactory.CreateCommandInstance, Tortenix.Xperios.Core.ICommandFactory.CreateCommandInstance
-            Return action
-        End Function
-
-        Public Function CreateTextChangedCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements Tortenix.Core.ICommandFactory.CreateTextChangedCommandInstance, Tortenix.Xperios.Core.ICommandFactory.CreateTextChangedCommandInstance
-            Return action
         End Function
     End Class
 

@@ -135,9 +135,9 @@ Public Class ViewsAndRepliesTests
         Answers.DataFolder = Path.Combine(Folder, "cache")
         Directory.CreateDirectory(Answers.DataFolder)
         Bootstrapper.PlatformHelper = CType(Answers.GetTransparentProxy(), IPlatformHelper)
-        Bootstrapper.Bind(Of Tortenix.Core.ICommandFactory)(New Commands)
-        Bootstrapper.Bind(Of Tortenix.Xperios.Core.ICommandFactory)(New Commands)
-        Bootstrapper.Bind(Of IViewLoader)(CType(New Views().GetTransparentProxy(), IViewLoader))
+        Bootstrapper.Bind(Of Tortenix.Core.ICommandFactory)(New TestCommands)
+        Bootstrapper.Bind(Of Tortenix.Xperios.Core.ICommandFactory)(New TestCommands)
+        Bootstrapper.Bind(Of IViewLoader)(CType(New MenuItemViews().GetTransparentProxy(), IViewLoader))
         Bootstrapper.ZendevioAuthentication = New SignIn.ZendevioAuthentication With {
             .SignInUser = New SignIn.ZendevioClaim With {.ZendevioID = ZendevioID, .Email = "r.iles@alder.example", .FirstName = "Rae", .Surname = "Iles", .ZendevioRole = "User"}}
         XperiosViewModel.CurrentCustomerModel = Nothing
@@ -368,33 +368,6 @@ Public Class ViewsAndRepliesTests
                                    If(Returns Is GetType(Task), Task.CompletedTask,
                                    If(Returns.IsValueType AndAlso Returns IsNot GetType(Void), Activator.CreateInstance(Returns), Nothing)))
             Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
-        End Function
-    End Class
-
-    ''' <summary>The views (030's ViewLoader in the program): each a stand-in that takes its data context.</summary>
-    Private Class Views
-        Inherits RealProxy
-
-        Public Sub New()
-            MyBase.New(GetType(IViewLoader))
-        End Sub
-
-        Public Overrides Function Invoke(Message As IMessage) As IMessage
-            Dim Method = CType(Message, IMethodCallMessage)
-            Return New ReturnMessage(If(Method.MethodName.StartsWith("GetMenuItem"), New XperiosConsoleTests.TestView, Nothing), Nothing, 0, Method.LogicalCallContext, Method)
-        End Function
-    End Class
-
-    ''' <summary>The command factory (030's GenericCommand in the program): a command is its action.</summary>
-    Private Class Commands
-        Implements Tortenix.Core.ICommandFactory, Tortenix.Xperios.Core.ICommandFactory
-
-        Public Function CreateCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements Tortenix.Core.ICommandFactory.CreateCommandInstance, Tortenix.Xperios.Core.ICommandFactory.CreateCommandInstance
-            Return action
-        End Function
-
-        Public Function CreateTextChangedCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements Tortenix.Core.ICommandFactory.CreateTextChangedCommandInstance, Tortenix.Xperios.Core.ICommandFactory.CreateTextChangedCommandInstance
-            Return action
         End Function
     End Class
 

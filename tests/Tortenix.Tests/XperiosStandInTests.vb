@@ -131,4 +131,33 @@ Public MustInherit Class XperiosStandInTests
         End Function
     End Class
 
+    ''' <summary>The views (030's ViewLoader in the program): a menu item's view is a stand-in that takes its data context.</summary>
+    Protected Class MenuItemViews
+        Inherits RealProxy
+
+        Public Sub New()
+            MyBase.New(GetType(IViewLoader))
+        End Sub
+
+        Public Overrides Function Invoke(Message As IMessage) As IMessage
+            Dim Method = CType(Message, IMethodCallMessage)
+            Return New ReturnMessage(If(Method.MethodName.StartsWith("GetMenuItem"), New XperiosConsoleTests.TestView, Nothing), Nothing, 0, Method.LogicalCallContext, Method)
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' The command factory (030's GenericCommand in the program): a command is its action.
+    ''' </summary>
+    Protected Class TestCommands
+        Implements Tortenix.Core.ICommandFactory, Tortenix.Xperios.Core.ICommandFactory
+
+        Public Function CreateCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements Tortenix.Core.ICommandFactory.CreateCommandInstance, Tortenix.Xperios.Core.ICommandFactory.CreateCommandInstance
+            Return action
+        End Function
+
+        Public Function CreateTextChangedCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements Tortenix.Core.ICommandFactory.CreateTextChangedCommandInstance, Tortenix.Xperios.Core.ICommandFactory.CreateTextChangedCommandInstance
+            Return action
+        End Function
+    End Class
+
 End Class
