@@ -106,7 +106,7 @@ Partial Public Class DataServer
             CardHolderWhere & " and l.Status = 'F' order by c.LastName, c.FirstName"}},
         {"BIQuery_PrintUsers", New ReportQuery With {.Tables = {"User", "Contact", "Teacher"}, .Sql = "
             select c.FirstName, c.LastName, c.Email from tblUser u join tblContact c on c.ContactID = u.UserID
-            where u.RecordDeleted = 0 and (@JobRole = '" & Guid.Empty.ToString & "' or u.UserID in (select TeacherID from tblTeacher where JobRole = @JobRole and RecordDeleted = 0))
+            where u.RecordDeleted = 0 and (@JobRole = @EmptyID or u.UserID in (select TeacherID from tblTeacher where JobRole = @JobRole and RecordDeleted = 0))
             order by c.LastName, c.FirstName"}},
         {"BIQuery_TeacherSchedule", New ReportQuery With {.Tables = {"Diary", "Teacher", "Contact", "ActivityPlanYear", "ActivityPlan", "Activity"}, .Sql = "
             select c.ContactID TeacherId, c.Title, c.FirstName TeacherFirstName, c.LastName TeacherLastName, c.KnownAs, c.Mobile1 MobileTelNo, c.Email EmailAddress, c.WorkEmail, c.Mobile1,
@@ -120,7 +120,7 @@ Partial Public Class DataServer
             left join tblActivityPlanYear y on y.ActivityPlanYear = e.ActivityPlanYear left join tblActivityPlan p on p.ActivityPlan = y.ActivityPlan
             left join tblActivity a on a.Activity = p.Activity left join tblContact v on v.ContactID = p.VenueID
             where e.RecordDeleted = 0 and e.StartDateTime >= @FromWeekDate and e.StartDateTime < strftime('%Y-%m-%d %H:%M:%f', @FromWeekDate, '+7 days')
-                and (@TeacherID = '" & Guid.Empty.ToString & "' or e.TeacherID = @TeacherID)
+                and (@TeacherID = @EmptyID or e.TeacherID = @TeacherID)
             order by c.LastName, c.FirstName, e.StartDateTime"}},
         {"BIQuery_ActivityHierarchy", New ReportQuery With {.Tables = {"TeacherActivityType", "ActivityGroup", "Activity"}, .Sql = "
             select t.TeacherActivityTypeDsc, g.ActivityGroupDsc, a.ActivityDsc from tblActivity a join tblActivityGroup g on g.ActivityGroup = a.ActivityGroup and g.RecordDeleted = 0
@@ -175,6 +175,8 @@ Partial Public Class DataServer
             Next
         End If
         Using Cmd As New SqliteCommand(Query.Sql, Db)
+            ' "No job role"/"no teacher" comes as the empty key, which the selects compare with @EmptyID.
+            Cmd.Parameters.AddWithValue("@EmptyID", ToDb(Guid.Empty))
             For Each Parameter In If(Command.SQLParameterModels, New List(Of SQLParameterModel))
                 Dim Value As Object
                 Select Case Parameter.ParameterDataType
