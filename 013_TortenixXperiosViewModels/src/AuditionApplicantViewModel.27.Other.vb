@@ -101,7 +101,7 @@ Partial Public Class AuditionApplicantViewModel
             If Not ReplyModel.Success Then
                 DisplayErrorMessage("Lookup AuditionTimeSlot", ReplyModel.ErrorContext, Nothing)
             Else
-                Me.m_AuditionTimeSlot_AuditionTimeSlotLK = New LKAuditionTimeSlotViewModel() With {.LKAuditionTimeSlotModel = ReplyModel.Model}
+                Me.m_AuditionTimeSlot_AuditionTimeSlotLK = New AuditionTimeSlotViewModel.LKAuditionTimeSlotViewModel() With {.LKAuditionTimeSlotModel = ReplyModel.Model}
                 ' Both names are raised so bindings on the lookup and on the display name
                 ' refresh together.
                 Me.RaisePropertyChanged("AuditionTimeSlot_AuditionTimeSlotLK")

@@ -10,7 +10,7 @@ Imports Tortenix.Xperios.Models
 Partial Public Class PupilViewModel
 
     'New Item cancelled and returned to ViewMode
-    Public Function AfterCancelNewItemAsync() As Task
+    Public Overrides Function AfterCancelNewItemAsync() As Task
         ' The toolbar is refreshed after the contact's cancel, so the buttons reflect the state
         ' after cancelling.
         AddHandler ContactViewModel.AfterCancel, Sub() RefreshToolbar()
@@ -18,7 +18,7 @@ Partial Public Class PupilViewModel
     End Function
 
     'Item refreshed
-    Public Function AfterRefreshItemAsync() As Task(Of ServerReplyContext)
+    Public Overrides Function AfterRefreshItemAsync() As Task(Of ServerReplyContext)
         AddHandler ContactViewModel.AfterRefresh, Sub() RefreshToolbar()
         Return MyBase.AfterRefreshItemAsync
     End Function

@@ -87,5 +87,6 @@ Partial Public Class TuitionApplicantViewModel
         HireViewModelCollection.ParentPupilActivityViewModelCollection = ParentCollection
 
         RaisePropertyChanged("HireViewModel")
+    End Function
 
 End Class

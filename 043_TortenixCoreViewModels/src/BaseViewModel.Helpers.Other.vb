@@ -19,4 +19,5 @@ Partial Public Class BaseViewModel
     End Sub
     Public Shared Sub DisplayErrorMessage(Title As String, ex As Exception)
         Bootstrapper.PlatformHelper.DisplayErrorMessage(Title, ex)
+    End Sub
 End Class
