@@ -88,7 +88,7 @@ Public Class frmExpense
 
     Public Overrides Function UpdateOK() As Boolean
         Try
-            If CurDisplayType = CoreV4.formDisplayType.view AndAlso tblExpense.ChangeTracker.State <> ObjectState.Deleted Then
+            If CurDisplayType = CoreV4.formDisplayType.Properties AndAlso tblExpense.ChangeTracker.State <> ObjectState.Deleted Then
                 Dim dtoRow As dtoExpenseLookup
 
                 'Does the record exist in the current DataTable?

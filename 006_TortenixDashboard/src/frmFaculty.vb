@@ -81,9 +81,9 @@ Public Class frmFaculty
 
     Public Overrides Function UpdateOK() As Boolean
         Try
-            ' The lookup list is touched only in view mode and never for a record marked deleted.
-            ' Existing rows are edited in place and new ones are appended.
-            If CurDisplayType = CoreV4.formDisplayType.view AndAlso tblFaculty.ChangeTracker.State <> ObjectState.Deleted Then
+            ' The lookup list is touched only on a card opened over the console's list and never for
+            ' a record marked deleted. Existing rows are edited in place and new ones are appended.
+            If CurDisplayType = CoreV4.formDisplayType.Properties AndAlso tblFaculty.ChangeTracker.State <> ObjectState.Deleted Then
                 Dim dtoRow As dtoFacultyLookup
 
                 'Does the record exist in the current DataTable?

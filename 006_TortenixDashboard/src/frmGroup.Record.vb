@@ -257,6 +257,22 @@ Partial Class frmGroup
                 tblGroupWaitingListList.AcceptAllChanges()
             End If
 
+            ' A card opened over the console's list keeps its row in step: the saved group's row
+            ' is edited, a new group gets a row of its own (as frmJobRole does).
+            If CurDisplayType = formDisplayType.Properties AndAlso tblGroup.ChangeTracker.State <> ObjectState.Deleted Then
+                Dim Row As dtoGroupLookup
+                If Me.Exists Then
+                    Row = DirectCast(Me.LKbm.Current, dtoGroupLookup)
+                Else
+                    Row = New dtoGroupLookup
+                    Me.LKView.Add(Row)
+                End If
+                Row.ID = tblGroup.GroupId
+                Row.Name = tblGroup.tblContact.ContactName
+                Me.LKbm.Position += 1
+                Me.LKbm.Position -= 1
+            End If
+
             Me.Exists = True
             Modified = False
             Return True

@@ -165,7 +165,7 @@ Public Class frmProvisionType
     Try
       setProgressText("Process Complete.")
 
-      If Me.CurDisplayType = CoreV4.formDisplayType.Copy Then
+      If Me.CurDisplayType = CoreV4.formDisplayType.Properties Then
         If tblProvisionType.ChangeTracker.State <> DataObject.Models.ObjectState.Deleted Then
           Dim activeRecord As DataObject.dtoProvisionTypeLookup
           If Me.Exists = True Then
@@ -376,7 +376,8 @@ Public Class frmProvisionType
 
     Me.optPeriodType.Visible = False
 
-    Me.Populate(CoreV4.formDisplayType.Update, provisionTypeID)
+    ' The single card has no list of the console's to keep in step.
+    Me.Populate(CoreV4.formDisplayType.SingleDisplay, provisionTypeID)
 
     Me.Show()
 

@@ -137,6 +137,21 @@ Partial Public Class frmSubscription
             Using proxy As New Subscription(Common.ConnectionKey)
                 proxy.UpdateSubscription(UpdateContext, tblSubscription)
             End Using
+            ' A card opened over the console's list keeps its row in step: the saved
+            ' subscription's row is edited, a new one gets a row of its own (as frmJobRole does).
+            If CurDisplayType = formDisplayType.Properties AndAlso tblSubscription.ChangeTracker.State <> ObjectState.Deleted Then
+                Dim Row As dtoSubscriptionLookup
+                If Me.Exists Then
+                    Row = DirectCast(Me.LKbm.Current, dtoSubscriptionLookup)
+                Else
+                    Row = New dtoSubscriptionLookup
+                    Me.LKView.Add(Row)
+                End If
+                Row.ID = tblSubscription.SubscriptionId
+                Row.Name = tblSubscription.Name
+                Me.LKbm.Position += 1
+                Me.LKbm.Position -= 1
+            End If
             Me.Exists = True
             Modified = False
             Return True

@@ -475,9 +475,10 @@ Partial Public Class frmTeacher
         Try
             Dim t As dtoTeacherLookup
 
-            ' The lookup entry is refreshed only for a new record that is not deleted. Exists
-            ' decides between updating the current entry and adding one.
-            If CurDisplayType = formDisplayType.AddNew Then
+            ' The lookup entry is refreshed only on a card opened over the console's list, for a
+            ' record that is not deleted. Exists decides between updating the current entry and
+            ' adding one.
+            If CurDisplayType = formDisplayType.Properties Then
                 If Not tblTeacher.ChangeTracker.State = ObjectState.Deleted Then
                     If Exists Then
                         t = CType(LKbm.Current, dtoTeacherLookup)

@@ -9,12 +9,11 @@ Public Enum formDisplayType As Integer
     ' the card opened over the console's list (Properties, as the console opens a listed row): the
     ' card keeps that list under Lookup, steps through it under frmRecordCard, offers New and
     ' Delete under Edit, and each form updates the list's row on a save under the name its UpdateOK
-    ' tests. AddNew, Copy and View stay apart: Parent's Create, the single provision type card and
-    ' the view-only contact buttons use them for a card without that list.
+    ' tests. AddNew and View stay apart: Parent's Create and the view-only contact buttons use
+    ' them for a card without that list (as SingleDisplay is the single provision type card's).
     [Add] = MultpleDisplay
     [AddNew] = 4
     [Change] = MultpleDisplay
-    [Copy] = 6
     [Create] = 7
     [Dialog] = 8
     [Display] = 9
