@@ -186,6 +186,7 @@ Partial Public Class frmAnalysis
                 tblSchema.Columns.Add(New DataColumn("IsAliased", GetType(Boolean)))
                 tblSchema.Columns.Add(New DataColumn("isRTF", GetType(Boolean)))
                 tblSchema.Columns.Add(New DataColumn("isXML", GetType(Boolean)))
+                tblSchema.Columns.Add(New DataColumn("isHidden", GetType(Boolean)))
                 ' Ordinals are zero-based in column order, so columns Id and Name get 0 and 1.
                 Dim ordinal As Integer = 0
                 For Each col As DataColumn In tbl.Columns
@@ -193,12 +194,13 @@ Partial Public Class frmAnalysis
                     NewDataRow("BaseTableName") = tbl.TableName
                     NewDataRow("ColumnName") = col.ColumnName
                     ' With no source query, the base name equals the column name. The column is
-                    ' therefore never aliased, RTF or XML.
+                    ' therefore never aliased, RTF, XML or hidden.
                     NewDataRow("BaseColumnName") = col.ColumnName
                     NewDataRow("ColumnOrdinal") = ordinal
                     NewDataRow("IsAliased") = False
                     NewDataRow("isRTF") = False
                     NewDataRow("isXML") = False
+                    NewDataRow("isHidden") = False
                     tblSchema.Rows.Add(NewDataRow)
                     ordinal += 1
                 Next
