@@ -390,7 +390,10 @@ Public Class TortenixBaseProxy
 
     ''' <summary>
     ''' Retries as GetAPPToSyncAsync does: only a 403 repeats the request; the body, when there is
-    ''' one, goes as JSON.
+    ''' one, goes as JSON. 038's pupil activity models (an event's delegates, a group's, a study's
+    ''' or an exam session's members) carry their values without DataMember under 014's
+    ''' DataContract, which Newtonsoft honours: these go and come as 039 writes and reads them
+    ''' (System.Text.Json).
     ''' </summary>
     Private Async Function SendAsync(Of R As {New, ServerReplyContext})(Method As HttpMethod, Api As String, Query As String, Body As Object, UseMasterDatabase As Boolean) As Task(Of R)
         Dim Reply As New R
@@ -404,11 +407,11 @@ Public Class TortenixBaseProxy
             Try
                 Using RequestMessage = New HttpRequestMessage(Method, URL)
                     RequestMessage.Headers.Authorization = New AuthenticationHeaderValue("APIKey", GetAPIKey(UseMasterDatabase))
-                    If Body IsNot Nothing Then RequestMessage.Content = New StringContent(JsonConvert.SerializeObject(Body), Encoding.UTF8, "application/json")
+                    If Body IsNot Nothing Then RequestMessage.Content = New StringContent(If(IsPupilActivity(Body.GetType), System.Text.Json.JsonSerializer.Serialize(Body), JsonConvert.SerializeObject(Body)), Encoding.UTF8, "application/json")
                     Using Response = Await TortenixHttpClient.SendAsync(RequestMessage).ConfigureAwait(False)
                         If Response.IsSuccessStatusCode Then
                             Dim WSJson As String = Await Response.Content.ReadAsStringAsync().ConfigureAwait(False)
-                            Reply = JsonConvert.DeserializeObject(Of R)(WSJson)
+                            Reply = If(IsPupilActivity(GetType(R)), System.Text.Json.JsonSerializer.Deserialize(Of R)(WSJson), JsonConvert.DeserializeObject(Of R)(WSJson))
                             Exit For
                         ElseIf Response.StatusCode <> HttpStatusCode.Forbidden Then
                             Reply.Success = False
@@ -433,6 +436,9 @@ Public Class TortenixBaseProxy
             End Try
         Next
         Return Reply
+    End Function
+    Private Shared Function IsPupilActivity(Type As Type) As Boolean
+        Return GetType(PupilActivityModel).IsAssignableFrom(Type) OrElse Type.GetGenericArguments.Any(AddressOf IsPupilActivity)
     End Function
 #End Region
 

@@ -9,8 +9,8 @@ Partial Public Class EventDelegateViewModelCollection
 
 
     ''' <summary>
-    ''' Sends the changed bookings for syncing, then removed bookings for deletion, then records
-    ''' marked deleted. Each step's server reply replaces the last, and a failed sync or delete
+    ''' Sends the changed bookings for syncing, then removed bookings for deletion, then the added,
+    ''' changed and deleted records. Each step's server reply replaces the last, and a failed sync or delete
     ''' reply is returned at once.
     ''' </summary>
     Public Overrides Async Function UpdateListAsync() As Task(Of ServerReplyContext)
@@ -104,12 +104,12 @@ Partial Public Class EventDelegateViewModelCollection
             If Not result.Success Then Return result
         End If
 
-        ' Records marked deleted go through the update call as their models, not through the
-        ' delete call.
-        Dim elist = Me.vmList.Cast(Of EventDelegateViewModel).Where(Function(vm) vm.ItemModelBase.IsDeleted).Select(Function(em) em.ItemModel).ToList()
+        ' The added, changed and deleted records go to the server as their models, as the other
+        ' activity collections send theirs (the local rows above are written as in sync with it).
+        Dim elist = Me.vmList.Cast(Of EventDelegateViewModel).Where(Function(vm) vm.ItemModelBase.IsAddedOrModifiedOrDeleted).Select(Function(em) em.ItemModel).ToList()
 
         ' Reloading details and advancing the progress counter happen only when at least one
-        ' record is marked deleted.
+        ' record was sent.
         If elist.Count > 0 Then
             ' A failed reply here does not return early. It skips reloading details but is still
             ' returned at the end.
