@@ -151,10 +151,10 @@ Partial Public Class ExamSessionApplicantViewModelCollection
     End If
 
     'Must also Save the Invoice
-    If CurrentListViewModel.DLInvoiceViewModelCollection IsNot Nothing _
+    If CurrentListViewModel?.DLInvoiceViewModelCollection IsNot Nothing _
       AndAlso CurrentListViewModel.DLInvoiceViewModelCollection.CurrentListViewModel IsNot Nothing _
       AndAlso CurrentListViewModel.DLInvoiceViewModelCollection.CurrentListViewModel.ItemModel IsNot Nothing Then
-      ' CurrentListViewModel itself is not checked and must be set before saving. An unmodified
+      ' With no applicant chosen (a new session) there is no invoice to save. An unmodified
       ' invoice causes no save call.
       If CurrentListViewModel.DLInvoiceViewModelCollection.CurrentListViewModel.ItemModel.IsModified Then
         vmReplyContext = Await CurrentListViewModel.DLInvoiceViewModelCollection.UpdateListAsync()

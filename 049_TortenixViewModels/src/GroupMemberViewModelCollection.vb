@@ -843,7 +843,8 @@ Public Class GroupMemberViewModelCollection
         End If
 
         'update the invoice if it has been modified
-        If CurrentListViewModel.DLInvoiceViewModelCollection IsNot Nothing AndAlso CurrentListViewModel.DLInvoiceViewModelCollection.CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.DLInvoiceViewModelCollection.CurrentListViewModel.ItemModel IsNot Nothing Then
+        ' With no member chosen (a new group) there is no invoice to save.
+        If CurrentListViewModel?.DLInvoiceViewModelCollection IsNot Nothing AndAlso CurrentListViewModel.DLInvoiceViewModelCollection.CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.DLInvoiceViewModelCollection.CurrentListViewModel.ItemModel IsNot Nothing Then
             If CurrentListViewModel.DLInvoiceViewModelCollection.CurrentListViewModel.ItemModel.IsModified Then
                 ReturnContext = Await CurrentListViewModel.DLInvoiceViewModelCollection.UpdateListAsync()
                 If ReturnContext.Success = False Then

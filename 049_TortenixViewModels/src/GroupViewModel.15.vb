@@ -143,11 +143,11 @@ Partial Public Class GroupViewModel
   End Function
 
   ''' <summary>
-  ''' No narration command exists in V5, so every command is left for the member activity
-  ''' handler.
+  ''' No narration command exists in V5: each key goes to the base (Add, Save and Delete), as
+  ''' PupilViewModel hands on what it does not claim; one it leaves is for the member activity handler.
   ''' </summary>
   Private Async Function ProcessNarrationCommandAsync(Param As String) As Task(Of CommandReplyContext)
-    Return Await Task.FromResult(New CommandReplyContext(False))
+    Return Await MyBase.ProcessCommandAsync(Param)
   End Function
 
 #End Region

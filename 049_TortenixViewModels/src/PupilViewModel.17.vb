@@ -41,6 +41,34 @@ Partial Public Class PupilViewModel
 
     End Function
 
+    ''' <summary>
+    ''' A new pupil of the console's own Pupil card (no contact card holds it) gets its contact as a
+    ''' contact card's pupil has one: a contact card over the pupil's own contact, keyed by the pupil,
+    ''' an individual of the pupil category, where its name is typed. A pupil made on a contact card
+    ''' keeps that card.
+    ''' </summary>
+    Public Overrides Sub AfterAddItem()
+        If ContactViewModel IsNot Nothing AndAlso Not IncludeContact Then Return
+        IncludeContact = True
+        With ItemModel.ContactModel
+            .ContactID = Me.PupilID
+            .ContactCategory = Me.ContactCategory
+            .Individual = True
+        End With
+        ContactViewModel = New ContactViewModel(Me, ParentContainerViewModel) With {.ItemModel = ItemModel.ContactModel}
+        ContactViewModel.ZendevioAccessViewModel = New ZendevioAccessViewModel With {.ContactViewModel = ContactViewModel}
+    End Sub
+
+    ''' <summary>
+    ''' The pupil's own contact (IncludeContact) is saved first, as a contact card saves itself before
+    ''' its pupil.
+    ''' </summary>
+    Public Overrides Async Function BeforeUpdateUserCode() As Task(Of ServerReplyContext)
+        Dim sr As ServerReplyContext = Await MyBase.BeforeUpdateUserCode()
+        If sr.Success AndAlso IncludeContact Then sr = Await ContactViewModel.Save()
+        Return sr
+    End Function
+
     Public Overrides Async Function AfterUpdateUserCode() As Task(Of ServerReplyContext)
 
         ' Each update below replaces sr, so the reply returned is from the last step that ran.

@@ -696,8 +696,8 @@ Partial Public Class PupilViewModel
       Dim _result As String = GetDisplayName()
       If _result = "" Then
         If Me.LKViewModel Is Nothing Then
-          ' Needs ContactViewModel, which the constructor creates only when IncludeContact is
-          ' True; the parameterless constructor never creates it.
+          ' Needs ContactViewModel: the constructor makes it when IncludeContact is True, a contact
+          ' card gives its pupil itself, and a new pupil of the console's card gets one (AfterAddItem).
           _result = CoreFunctions.IIf(Me.ContactViewModel.ContactName Is Nothing, "", Me.ContactViewModel.ContactName)
           If _result = "" Then
             If ItemModel IsNot Nothing Then

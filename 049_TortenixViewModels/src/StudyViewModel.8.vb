@@ -111,6 +111,43 @@ Partial Public Class StudyViewModel
 
 #End Region
 
+#Region "Lookups"
+
+    ''' <summary>
+    ''' Loads the service types and VAT codes that a new study takes its first of (SetLookupValues),
+    ''' once, as the Xperios StudyViewModel.LoadLookupsAsync loads them; a failed reply leaves an empty list.
+    ''' </summary>
+    Public Overrides Async Function LoadLookups() As Task(Of Boolean)
+        If Not LookupsLoaded Then
+            LookupsLoaded = True
+
+            Dim ServiceTypeReply = Await New ServiceTypeProxy().ServiceTypeLookupAsync("", False).ConfigureAwait(False)
+            Dim ServiceTypeVMList As New List(Of LKServiceTypeViewModel)
+            If ServiceTypeReply.Success Then
+                For Each Model In ServiceTypeReply.ModelList
+                    ServiceTypeVMList.Add(New LKServiceTypeViewModel With {.LKServiceTypeModel = Model})
+                Next
+            End If
+            Me.ServiceTypeLK = ServiceTypeVMList
+            RaisePropertyChanged("AvailableServiceTypeLK")
+            RaisePropertyChanged("ServiceType_DisplayName")
+
+            Dim VATCodeReply = Await New VATCodeProxy().VATCodeLookupAsync("", False).ConfigureAwait(False)
+            Dim VATCodeVMList As New List(Of LKVATCodeViewModel)
+            If VATCodeReply.Success Then
+                For Each Model In VATCodeReply.ModelList
+                    VATCodeVMList.Add(New LKVATCodeViewModel With {.LKVATCodeModel = Model})
+                Next
+            End If
+            Me.VATCodeLK = VATCodeVMList
+            RaisePropertyChanged("AvailableVATCodeLK")
+            RaisePropertyChanged("VATCode_DisplayName")
+        End If
+        Return True
+    End Function
+
+#End Region
+
 #Region "List Lookups"
 
     Public Enum vmStudyListLookupEnum

@@ -21,7 +21,7 @@ Public Class V5JobsTests
 
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-v5jobs-" & Guid.NewGuid.ToString("N"))
     Private ReadOnly Server As StandInServer
-    Private ReadOnly Platform As New TestPlatform
+    Friend ReadOnly Platform As New TestPlatform
     Private ReadOnly Views As New TestViews
     Private ReadOnly ZendevioClient As New HttpClient
     Private ReadOnly ZendevioID As Guid = Guid.NewGuid
@@ -30,7 +30,7 @@ Public Class V5JobsTests
     Private ReadOnly WasConsole As ConsoleViewModel = EnsembleViewModel.ConsoleViewModel
     Private ReadOnly WasDatabaseManager As DatabaseManagerViewModel = EnsembleViewModel.DatabaseManagerViewModel
     Private ReadOnly UIThreadContext As Threading.SynchronizationContext = Bootstrapper.UIThread_Context
-    Private Key As String
+    Friend Key As String
 
     Public Sub New()
         Server = New StandInServer(Path.Combine(Folder, "server"))
@@ -77,7 +77,7 @@ Public Class V5JobsTests
     ''' named, or in none) and a department; then V5 starts on it: sign-in, the database opened, the
     ''' console, and the first sync up to the menu, whose loop then stops before the user works.
     ''' </summary>
-    Private Async Function StartAsync(ParamArray Rights As String()) As Task(Of ConsoleViewModel)
+    Friend Async Function StartAsync(ParamArray Rights As String()) As Task(Of ConsoleViewModel)
         Stored(Await New ZendevioADProxy().CreateUserAsync(New ZendevioContactModel With {.ZendevioID = ZendevioID, .GivenName = "Jo", .Surname = "Hart"}))
         Dim Customer As New CustomerModel With {.CustomerID = Guid.NewGuid, .CustomerNo = 300501, .APIKey0 = Guid.NewGuid, .DatabaseMinorVersion = 12}
         Customer.ContactModel.ContactID = Customer.CustomerID
@@ -103,13 +103,15 @@ Public Class V5JobsTests
         End If
         Stored(Await New ConfigurationProxy(Key).UpdateConfigurationAsync(New ConfigurationModel With {.BusinessName = "Riverside Ltd", .UseDepartment = True, .FromEmail = "office@riverside.example"}))
         Stored(Await New DepartmentProxy(Key).UpdateDepartmentAsync(New DepartmentModel With {.DepartmentDsc = "Strings"}))
-        ' What a new event takes its defaults from: a centre, a service type, a ledger code and a VAT code.
+        ' What a new event, group or study takes its defaults from: a centre, a service type of each, a ledger code and a VAT code.
         Dim Centre As New CentreModel With {.CentreID = Guid.NewGuid}
         Centre.ContactModel.ContactID = Centre.CentreID
         Centre.ContactModel.ContactName = "Riverside Centre"
         Stored(Await New ContactProxy(Key).UpdateContactAsync(Centre.ContactModel))
         Stored(Await New CentreProxy(Key).UpdateCentreAsync(Centre))
         Stored(Await New ServiceTypeProxy(Key).UpdateServiceTypeAsync(New ServiceTypeModel With {.ServiceTypeDsc = "Concerts", .ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Events, .FromEmail = "concerts@riverside.example"}))
+        Stored(Await New ServiceTypeProxy(Key).UpdateServiceTypeAsync(New ServiceTypeModel With {.ServiceTypeDsc = "Youth Groups", .ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.GroupMembership}))
+        Stored(Await New ServiceTypeProxy(Key).UpdateServiceTypeAsync(New ServiceTypeModel With {.ServiceTypeDsc = "Summer Studies", .ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Study}))
         Stored(Await New LedgerCodeProxy(Key).UpdateLedgerCodeAsync(New LedgerCodeModel With {.LedgerCode = Guid.NewGuid, .LedgerCodeDsc = "Events"}))
         Stored(Await New VATCodeProxy(Key).UpdateVATCodeAsync(New VATCodeModel With {.VATCode = Guid.NewGuid, .VATCodeDsc = "Zero"}))
 
@@ -135,7 +137,7 @@ Public Class V5JobsTests
         Assert.True(Reply.Success, Reply.ErrorContext?.Message)
     End Sub
 
-    Private Async Function WaitUntilAsync(Condition As Func(Of Boolean), What As String) As Task
+    Friend Async Function WaitUntilAsync(Condition As Func(Of Boolean), What As String) As Task
         Dim Until = Date.Now.AddSeconds(30)
         While Not Condition()
             If Date.Now > Until Then Assert.Fail("Waited in vain for " & What & ": " & String.Join("; ", Platform.Errors))
@@ -144,7 +146,7 @@ Public Class V5JobsTests
     End Function
 
     ''' <summary>The menu's heading, then its entry; the entry's list once loaded.</summary>
-    Private Async Function OpenAsync(Console As ConsoleViewModel, Heading As String, Entry As String) As Task(Of LKBaseViewModelCollection)
+    Friend Async Function OpenAsync(Console As ConsoleViewModel, Heading As String, Entry As String) As Task(Of LKBaseViewModelCollection)
         Console.MenuBarButtonCommand.Execute(Heading)
         Console.MenuBarButtonCommand.Execute(Entry)
         Await WaitUntilAsync(Function() Console.DisplayMode = ConsoleViewModel.DisplayModeEnum.RecordCardDataDisplay, "the " & Entry & " list")
@@ -351,7 +353,7 @@ Public Class V5JobsTests
     ''' The platform's calls (026's WPF PlatformHelper in the program): V5's settings, the data
     ''' folder, UI calls run at once, questions answered Yes and kept, error messages kept.
     ''' </summary>
-    Private Class TestPlatform
+    Friend Class TestPlatform
         Inherits RealProxy
 
         Public DataFolder As String
