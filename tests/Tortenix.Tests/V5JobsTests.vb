@@ -103,13 +103,15 @@ Public Class V5JobsTests
         End If
         Stored(Await New ConfigurationProxy(Key).UpdateConfigurationAsync(New ConfigurationModel With {.BusinessName = "Riverside Ltd", .UseDepartment = True, .FromEmail = "office@riverside.example"}))
         Stored(Await New DepartmentProxy(Key).UpdateDepartmentAsync(New DepartmentModel With {.DepartmentDsc = "Strings"}))
-        ' What a new event takes its defaults from: a centre, a service type, a ledger code and a VAT code.
+        ' What a new event, group or study takes its defaults from: a centre, a service type of each, a ledger code and a VAT code.
         Dim Centre As New CentreModel With {.CentreID = Guid.NewGuid}
         Centre.ContactModel.ContactID = Centre.CentreID
         Centre.ContactModel.ContactName = "Riverside Centre"
         Stored(Await New ContactProxy(Key).UpdateContactAsync(Centre.ContactModel))
         Stored(Await New CentreProxy(Key).UpdateCentreAsync(Centre))
         Stored(Await New ServiceTypeProxy(Key).UpdateServiceTypeAsync(New ServiceTypeModel With {.ServiceTypeDsc = "Concerts", .ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Events, .FromEmail = "concerts@riverside.example"}))
+        Stored(Await New ServiceTypeProxy(Key).UpdateServiceTypeAsync(New ServiceTypeModel With {.ServiceTypeDsc = "Youth Groups", .ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.GroupMembership}))
+        Stored(Await New ServiceTypeProxy(Key).UpdateServiceTypeAsync(New ServiceTypeModel With {.ServiceTypeDsc = "Summer Studies", .ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Study}))
         Stored(Await New LedgerCodeProxy(Key).UpdateLedgerCodeAsync(New LedgerCodeModel With {.LedgerCode = Guid.NewGuid, .LedgerCodeDsc = "Events"}))
         Stored(Await New VATCodeProxy(Key).UpdateVATCodeAsync(New VATCodeModel With {.VATCode = Guid.NewGuid, .VATCodeDsc = "Zero"}))
 
