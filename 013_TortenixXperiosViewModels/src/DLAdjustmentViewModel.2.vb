@@ -6,8 +6,9 @@ Imports Tortenix.Xperios.ViewModels.DLAdjustmentViewModel
 
 Partial Public Class DLAdjustmentViewModel
 
-    ' The ledger code of an adjustment: a ledger journal.
-    Public Const DLTransType As Integer = XperiosEnums.TransTypeEnum.DebtorLedgerJournal
+    ' The ledger code of an adjustment: a credit, as the ledger posts it (Post Adjustment Credit);
+    ' 810 is a journal's (DLJournalViewModel).
+    Public Const DLTransType As Integer = XperiosEnums.TransTypeEnum.DebtorLedgerCredit
 
 
 #Region "Properties"

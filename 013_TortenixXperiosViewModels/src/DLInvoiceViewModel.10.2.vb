@@ -8,6 +8,46 @@ Partial Public Class DLInvoiceViewModel
     Inherits ContactLedgerViewModel
 
 
+    Public ReadOnly Property Payments As Decimal
+        Get
+            ' Once associated transactions are loaded the figure is rebuilt from the ledger
+            ' rows allocated to this invoice; before that the stored PaidValue is returned as
+            ' it stands.
+            If AssociatedTransactionsLoaded Then
+                Dim S_Payments As Decimal = 0
+                ' Rows with no ItemModelBase are still counted; only rows whose model is
+                ' marked deleted are skipped.
+                For Each VM In ContactLedgerViewModelCollection.VmList.Where(Function(x) x.ItemModelBase Is Nothing OrElse x.ItemModelBase.IsDeleted = False)
+                    If VM.InvoiceTransID = TransID Then
+                        ' Type 520 adds to the total; types 560, 120, 125 and 810 subtract,
+                        ' and any other type is ignored. For example, a 520 row of 100 and a
+                        ' 125 row of 30 give 70, and a later approved 560 row of 20 brings it
+                        ' to 50.
+                        Select Case VM.TransType
+                            Case 520
+                                S_Payments += VM.TransValue
+                            Case 560
+                                ' Type 560 and type 120 rows count only once their status is
+                                ' "A"; with any other status they leave the total unchanged,
+                                ' while 125 and 810 rows subtract whatever their status.
+                                If VM.Status <> "A" Then Continue For
+                                S_Payments -= VM.TransValue
+                            Case 120
+                                If VM.Status <> "A" Then Continue For
+                                S_Payments -= VM.TransValue
+                            Case 125
+                                S_Payments -= VM.TransValue
+                            Case 810
+                                S_Payments -= VM.TransValue
+                        End Select
+                    End If
+                Next
+                Return S_Payments
+            Else
+                Return Me.PaidValue
+            End If
+        End Get
+    End Property
 
     Private m_ShowRejected As Boolean
 
@@ -15,9 +55,9 @@ Partial Public Class DLInvoiceViewModel
         Get
             ' Before related transactions load, the stored TransValue is shown instead.
             If AssociatedTransactionsLoaded = False Then Return TransValue
-            ' Only rows carrying this invoice's own TransID are summed, less any type 110
-            ' rows; rows merely allocated to it through InvoiceTransID are not included.
-            Return RelatedTransactions.Where(Function(x) x.TransType <> 110 AndAlso x.TransID = TransID).Sum(Function(x) x.TransValue)
+            ' The invoice's own row (its TransID, type 110); rows allocated to it through
+            ' InvoiceTransID are Payments.
+            Return RelatedTransactions.Where(Function(x) x.TransType = 110 AndAlso x.TransID = TransID).Sum(Function(x) x.TransValue)
         End Get
     End Property
 

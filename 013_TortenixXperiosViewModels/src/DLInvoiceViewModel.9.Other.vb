@@ -27,4 +27,39 @@ Partial Public Class DLInvoiceViewModel
         End Get
     End Property
 
+    ''' <summary>
+    ''' Only receipts, adjustments, refunds and types 125 and 810 with status P or A count.
+    ''' Receipts add whether pending or authorised. Adjustments and refunds subtract only once
+    ''' authorised. Types 125 and 810 subtract at either status. Example: receipt 100 (P),
+    ''' adjustment 20 (A) and refund 30 (P) give 100 - 20 = 80.
+    ''' </summary>
+    Public ReadOnly Property Payments As Decimal
+        Get
+            If AssociatedTransactionsLoaded = True Then
+                Dim associatedpaymentstotal As Decimal = 0.00
+                For Each rt In ContactLedgerViewModelCollection.VmList.Where(Function(x) x.Status = "P" Or x.Status = "A").ToList
+                    Select Case rt.TransType
+                        Case DLReceiptViewModel.DLTransType
+                            associatedpaymentstotal += rt.TransValue
+                        Case DLAdjustmentViewModel.DLTransType
+                            If rt.Status = "A" Then
+                                associatedpaymentstotal += -rt.TransValue
+                            End If
+                        Case DLRefundViewModel.DLTransType
+                            If rt.Status = "A" Then
+                                associatedpaymentstotal += -rt.TransValue
+                            End If
+                        Case 125
+                            associatedpaymentstotal += -rt.TransValue
+                        Case 810
+                            associatedpaymentstotal += -rt.TransValue
+                    End Select
+                Next
+                Return associatedpaymentstotal
+            Else
+                Return PaidValue
+            End If
+        End Get
+    End Property
+
 End Class

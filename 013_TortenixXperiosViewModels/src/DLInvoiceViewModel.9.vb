@@ -66,41 +66,6 @@ Partial Public Class DLInvoiceViewModel
             Return "Sum of Receipts less any Refunds"
         End Get
     End Property
-    ''' <summary>
-    ''' Only the receipts, adjustments, refunds and types 125 and 810 allocated to this invoice
-    ''' (their InvoiceTransID is its TransID) with status P or A count.
-    ''' Receipts add whether pending or authorised. Adjustments and refunds subtract only once
-    ''' authorised. Types 125 and 810 subtract at either status. Example: receipt 100 (P),
-    ''' adjustment 20 (A) and refund 30 (P) give 100 - 20 = 80.
-    ''' </summary>
-    Public ReadOnly Property Payments As Decimal
-        Get
-            If AssociatedTransactionsLoaded = True Then
-                Dim associatedpaymentstotal As Decimal = 0.00
-                For Each rt In ContactLedgerViewModelCollection.VmList.Where(Function(x) x.InvoiceTransID = TransID AndAlso (x.Status = "P" Or x.Status = "A")).ToList
-                    Select Case rt.TransType
-                        Case DLReceiptViewModel.DLTransType
-                            associatedpaymentstotal += rt.TransValue
-                        Case DLAdjustmentViewModel.DLTransType
-                            If rt.Status = "A" Then
-                                associatedpaymentstotal += -rt.TransValue
-                            End If
-                        Case DLRefundViewModel.DLTransType
-                            If rt.Status = "A" Then
-                                associatedpaymentstotal += -rt.TransValue
-                            End If
-                        Case 125
-                            associatedpaymentstotal += -rt.TransValue
-                        Case 810
-                            associatedpaymentstotal += -rt.TransValue
-                    End Select
-                Next
-                Return associatedpaymentstotal
-            Else
-                Return PaidValue
-            End If
-        End Get
-    End Property
     Public ReadOnly Property Payments_Label As String
         Get
             Return XperiosLanguage.GetLanguageString("Payments_Label", "Receipts & Adj's")

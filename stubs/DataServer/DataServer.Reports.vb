@@ -7,7 +7,10 @@
 ' row model (BIQuery_<Name>Model), each of the model's type, those the select does not fill empty.
 ' The ledger adds up as 038 DebtorModel's vw_Debtor_Ledger adds it up: invoices, authorised
 ' adjustments (a credit holds negative values), authorised refund lines and journals, less authorised
-' receipts. A command naming no query held here is answered with an error.
+' receipts. Any other command is a stored query's own select (ExtractDataViewModel's RunQuery posts
+' its QuerySQL to SQLManager/ExecuteSelectSchemaInfo, then SQLManager/ExecuteSelectAsJson), run as it
+' stands, its values bound as parameters likewise: a select and nothing else is run, anything else is
+' refused; a select the database cannot run is answered with SQLite's error.
 Imports Microsoft.Data.Sqlite
 Imports Newtonsoft.Json
 Imports Tortenix.Xperios.Models
@@ -153,22 +156,37 @@ Partial Public Class DataServer
     End Function
 
     ''' <summary>
-    ''' The query's rows in a table of its row model's columns (a query that has no 038 model keeps
-    ''' the columns its select names); Nothing, with the reason set on Reply, when the command names
-    ''' no query held here.
+    ''' The query's rows as a JSON array of objects, one member a column, a column with no value left
+    ''' out (039's ExecuteSelectAsJsonAsync types them by the columns that ExecuteSelectSchemaInfo gave).
+    ''' </summary>
+    Private Function ExecuteSelectAsJson(Db As SqliteConnection, Body As String) As ServerReplyContext
+        Dim Reply As New ServerObjectReplyContext(Of String)
+        Dim Rows = ReadReportRows(Db, Body, Reply)
+        If Rows IsNot Nothing Then Reply.ReplyObject = JsonConvert.SerializeObject(Rows, New JsonSerializerSettings With {.NullValueHandling = NullValueHandling.Ignore})
+        Return Reply
+    End Function
+
+    ''' <summary>
+    ''' The query's rows in a table of its row model's columns (a query that has no 038 model, and a
+    ''' stored query's select, keep the columns the select names); Nothing, with the reason set on
+    ''' Reply, when the command is neither a query held here nor a select and nothing else.
     ''' </summary>
     Private Function ReadReportRows(Db As SqliteConnection, Body As String, Reply As ServerReplyContext) As DataTable
         Dim Command = JsonConvert.DeserializeObject(Of SQLCommandModel)(Body)
         Dim Query As ReportQuery = Nothing
-        If Not ReportQueries.TryGetValue(If(Command?.Commandtext, ""), Query) Then
-            Reply.SetError("Execute Select Query", $"The data server holds no query {Command?.Commandtext}")
+        Dim RowModel As Type = Nothing
+        If ReportQueries.TryGetValue(If(Command?.Commandtext, ""), Query) Then
+            For Each Name In Query.Tables
+                EnsureTable(Db, GetModelTable(Name))
+            Next
+            RowModel = ModelAssembly.GetType($"Tortenix.Xperios.Models.{Command.Commandtext}Model", False, True)
+        ElseIf IsSelectOnly(Db, Command?.Commandtext) Then
+            Query = New ReportQuery With {.Sql = Command.Commandtext}
+        Else
+            Reply.SetError("Execute Select Query", $"The data server runs a select and nothing else, not {Command?.Commandtext}")
             Return Nothing
         End If
-        For Each Name In Query.Tables
-            EnsureTable(Db, GetModelTable(Name))
-        Next
         Dim Rows As New DataTable(Command.Commandtext)
-        Dim RowModel = ModelAssembly.GetType($"Tortenix.Xperios.Models.{Command.Commandtext}Model", False, True)
         If RowModel IsNot Nothing Then
             For Each Prop In RowModel.GetProperties().Where(Function(p) p.DeclaringType Is RowModel AndAlso IsColumnType(p.PropertyType))
                 Rows.Columns.Add(Prop.Name, If(Nullable.GetUnderlyingType(Prop.PropertyType), Prop.PropertyType))
@@ -202,6 +220,22 @@ Partial Public Class DataServer
             End Using
         End Using
         Return Rows
+    End Function
+
+    ''' <summary>
+    ''' Whether Sql is a select and nothing else: it begins with SELECT (or WITH), and SQLite takes it
+    ''' as one statement that writes nothing, with only blanks after it. A text SQLite cannot prepare
+    ''' passes, so that running it answers with SQLite's own error.
+    ''' </summary>
+    Private Shared Function IsSelectOnly(Db As SqliteConnection, Sql As String) As Boolean
+        Dim Text = If(Sql, "").TrimStart()
+        If Not (Text.StartsWith("select", StringComparison.OrdinalIgnoreCase) OrElse Text.StartsWith("with", StringComparison.OrdinalIgnoreCase)) Then Return False
+        Dim Statement As SQLitePCL.sqlite3_stmt = Nothing
+        Dim Rest As String = Nothing
+        If SQLitePCL.raw.sqlite3_prepare_v2(Db.Handle, Text, Statement, Rest) <> SQLitePCL.raw.SQLITE_OK Then Return True
+        Using Statement
+            Return SQLitePCL.raw.sqlite3_stmt_readonly(Statement) <> 0 AndAlso String.IsNullOrWhiteSpace(Rest)
+        End Using
     End Function
 
 End Class

@@ -164,6 +164,7 @@ Partial Public Class DataServer
                     Case "contact/mergematchingcontacts" : Return MergeMatchingContacts(Db, Guid.Parse(Query("PrimaryContactID")))
                     Case "sqlmanager/executeselectquery" : Return ExecuteSelectQuery(Db, Body)
                     Case "sqlmanager/executeselectschemainfo" : Return ExecuteSelectSchemaInfo(Db, Body)
+                    Case "sqlmanager/executeselectasjson" : Return ExecuteSelectAsJson(Db, Body)
                 End Select
 
                 If ModelSource Is V5Models Then
