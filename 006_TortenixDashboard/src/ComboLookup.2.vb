@@ -396,14 +396,14 @@ Partial Public Class ComboLookup
             .DisplayMember = String.Empty
             .ValueMember = String.Empty
             .DataSource = lst
-            .DisplayMember = "EthnicGroupDsc"
+            .DisplayMember = "RecordDsc"
             .ValueMember = "id"
             .DataBind()
 
             CoreV4.ComboLookupBase.SetText(cbx, False)
             ' Column 0 is hidden by position, while Archive is hidden by key.
             .DisplayLayout.Bands(0).Columns(0).Hidden = True
-            .DisplayLayout.Bands(0).Columns("EthnicGroupDsc").Width() = IIf(cbx.Width < 150, 150, cbx.Width)
+            .DisplayLayout.Bands(0).Columns("RecordDsc").Width() = IIf(cbx.Width < 150, 150, cbx.Width)
             .DisplayLayout.Bands(0).Columns("Archive").Hidden = True
         End With
     End Sub

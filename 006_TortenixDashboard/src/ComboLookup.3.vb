@@ -380,13 +380,13 @@ Partial Public Class ComboLookup
             .ValueMember = ""
 
             cbx.DataSource = bindlist
-            cbx.DisplayMember = "RelationshipTypeDsc"
+            cbx.DisplayMember = "RecordDsc"
             cbx.ValueMember = "id"
             .DataBind()
             SetText(cbx, False)
 
             .DisplayLayout.Bands(0).Columns("ID").Hidden = True
-            .DisplayLayout.Bands(0).Columns("RelationshipTypeDsc").Hidden = False
+            .DisplayLayout.Bands(0).Columns("RecordDsc").Hidden = False
             .DisplayLayout.Bands(0).Columns("Archive").Hidden = True
             .DisplayLayout.Bands(0).Columns("AvailableOnline").Hidden = True
             .DisplayLayout.Bands(0).Columns("Position").Hidden = True

@@ -343,14 +343,14 @@ Partial Public Class ComboLookup
             .DisplayMember = ""
             .ValueMember = ""
             .DataSource = cbo
-            .DisplayMember = "CommentText"
+            .DisplayMember = "RecordDsc"
             .ValueMember = "id"
 
             .DataBind()
             Call ComboLookupBase.SetText(cbx, False)
 
             .DisplayLayout.Bands(0).Columns("id").Hidden = True
-            .DisplayLayout.Bands(0).Columns("CommentText").Width = IIf(cbx.Width < 150, 150, cbx.Width)
+            .DisplayLayout.Bands(0).Columns("RecordDsc").Width = IIf(cbx.Width < 150, 150, cbx.Width)
             .DisplayLayout.Bands(0).Columns("Archive").Hidden = True
         End With
     End Sub
@@ -407,14 +407,14 @@ Partial Public Class ComboLookup
             .DisplayMember = ""
             .ValueMember = ""
             .DataSource = cbo
-            .DisplayMember = "LevelDsc"
+            .DisplayMember = "RecordDsc"
             .ValueMember = "id"
 
             .DataBind()
             Call ComboLookupBase.SetText(cbx, False)
 
             .DisplayLayout.Bands(0).Columns("id").Hidden = True
-            .DisplayLayout.Bands(0).Columns("LevelDsc").Width = IIf(cbx.Width < 150, 150, cbx.Width)
+            .DisplayLayout.Bands(0).Columns("RecordDsc").Width = IIf(cbx.Width < 150, 150, cbx.Width)
             .DisplayLayout.Bands(0).Columns("Archive").Hidden = True
         End With
     End Sub
