@@ -56,6 +56,9 @@ Namespace Infragistics.Win.AppStyling.Runtime
         Public Sub New(hasStyle As DefaultableBoolean)
             Me.HasStyle = hasStyle
         End Sub
+        Public Sub New(styleSetName As String)
+            Me.New(styleSetName, DefaultableBoolean.Default)
+        End Sub
         Public Sub New(styleSetName As String, hasStyle As DefaultableBoolean)
             Me.StyleSetName = styleSetName
             Me.HasStyle = hasStyle

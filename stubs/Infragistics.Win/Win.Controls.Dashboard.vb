@@ -382,12 +382,17 @@ Namespace Infragistics.Win.UltraWinDataSource
 
     Public Class UltraDataSource
         Inherits Component
+        Implements ISupportInitialize
         Public Sub New()
         End Sub
         Public Sub New(container As IContainer)
             If container IsNot Nothing Then container.Add(Me)
         End Sub
         Public Property Band As New UltraDataBand()
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
     End Class
 
 End Namespace

@@ -1,8 +1,8 @@
 ' Stand-in for Infragistics.Win.UltraWinGrid of the commercial WinForms control library (UltraGrid,
 ' UltraCombo and their layout, bands, columns, rows and cells), which can't be had. The grid is a
 ' plain Control that reads its rows from its DataSource (any list or DataTable/DataView, through
-' ListBindingHelper); cells read and write the bound item's properties. Layout settings are kept
-' as values.
+' ListBindingHelper); cells read and write the bound item's properties (a designer-defined unbound
+' column's cells hold their own values). Layout settings are kept as values.
 
 Imports System.Collections.ObjectModel
 
@@ -657,15 +657,22 @@ Namespace Infragistics.Win.UltraWinGrid
             Expanded = False
         End Sub
 
+        ''' <summary>The values of the cells of unbound columns (no property of the item), by column.</summary>
+        Private ReadOnly m_Unbound As New Dictionary(Of UltraGridColumn, Object)
+
         Friend Function GetCellValue(column As UltraGridColumn) As Object
             Dim pd = FindProperty(column.Key)
-            If pd Is Nothing Then Return Nothing
+            If pd Is Nothing Then Return If(m_Unbound.ContainsKey(column), m_Unbound(column), Nothing)
             Return pd.GetValue(ListObject)
         End Function
 
         Friend Sub SetCellValue(column As UltraGridColumn, value As Object)
             Dim pd = FindProperty(column.Key)
-            If pd Is Nothing Then Return
+            If pd Is Nothing Then
+                m_Unbound(column) = value
+                If Grid IsNot Nothing Then Grid.RaiseAfterCellUpdate(Cells(column))
+                Return
+            End If
             If value IsNot Nothing AndAlso Not TypeOf value Is DBNull AndAlso Not pd.PropertyType.IsInstanceOfType(value) Then
                 Dim t = If(Nullable.GetUnderlyingType(pd.PropertyType), pd.PropertyType)
                 value = Convert.ChangeType(value, t)
@@ -903,9 +910,27 @@ Namespace Infragistics.Win.UltraWinGrid
     Public MustInherit Class UltraGridBase
         Inherits Control
         Implements ISupportInitialize
+        ''' <summary>
+        ''' While the designer initialises the grid, it binds once, at EndInit, to the source and
+        ''' member it was given; to a source still being initialised (a BindingSource), once that
+        ''' source is.
+        ''' </summary>
+        Private m_Initialising As Boolean
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            m_Initialising = True
         End Sub
         Public Sub EndInit() Implements ISupportInitialize.EndInit
+            m_Initialising = False
+            Dim Source = TryCast(m_DataSource, ISupportInitializeNotification)
+            If Source IsNot Nothing AndAlso Not Source.IsInitialized Then
+                AddHandler Source.Initialized, AddressOf DataSourceInitialized
+            ElseIf m_DataSource IsNot Nothing Then
+                DataBind()
+            End If
+        End Sub
+        Private Sub DataSourceInitialized(sender As Object, e As EventArgs)
+            RemoveHandler CType(sender, ISupportInitializeNotification).Initialized, AddressOf DataSourceInitialized
+            If sender Is m_DataSource Then DataBind()
         End Sub
         Private m_DataSource As Object
         Private m_DataMember As String = ""
@@ -951,7 +976,7 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
             Set(value As Object)
                 m_DataSource = value
-                DataBind()
+                If Not m_Initialising Then DataBind()
             End Set
         End Property
 
@@ -961,7 +986,7 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
             Set(value As String)
                 m_DataMember = If(value, "")
-                DataBind()
+                If Not m_Initialising Then DataBind()
             End Set
         End Property
 
