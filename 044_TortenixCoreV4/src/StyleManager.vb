@@ -18,24 +18,24 @@ Public Class StyleManager
 
         Dim oassem As Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim strRunningPath As String = System.IO.Path.GetDirectoryName(oassem.Location)
-        Dim diImages As DirectoryInfo = New DirectoryInfo(strRunningPath & "\Images")
+        Dim diImages As DirectoryInfo = New DirectoryInfo(Path.Combine(strRunningPath, "Images"))
         If Not diImages.Exists Then diImages.Create()
 
-        Dim diff = New FileInfo(String.Format("{0}\Images\Logo16{1}.png", strRunningPath, Common.Product.Key))
+        Dim diff = New FileInfo(Path.Combine(strRunningPath, "Images", String.Format("Logo16{0}.png", Common.Product.Key)))
         If Not diff.Exists Then
             '//Save from resource..
             Dim bImage As Bitmap = My.Resources.ResourceManager.GetObject(String.Format("Logo16{0}", Common.Product.Key))
             bImage.Save(diff.FullName)
         End If
 
-        diff = New FileInfo(String.Format("{0}\Images\Logo32{1}.png", strRunningPath, Common.Product.Key))
+        diff = New FileInfo(Path.Combine(strRunningPath, "Images", String.Format("Logo32{0}.png", Common.Product.Key)))
         If Not diff.Exists Then
             '//Save from resource..
             Dim bImage As Bitmap = My.Resources.ResourceManager.GetObject(String.Format("Logo32{0}", Common.Product.Key))
             bImage.Save(diff.FullName)
         End If
 
-        diff = New FileInfo(String.Format("{0}\Images\LogoMenu{1}.png", strRunningPath, Common.Product.Key))
+        diff = New FileInfo(Path.Combine(strRunningPath, "Images", String.Format("LogoMenu{0}.png", Common.Product.Key)))
         If Not diff.Exists Then
             '//Save from resource..
             Dim bImage As Bitmap = My.Resources.ResourceManager.GetObject(String.Format("LogoMenu{0}", Common.Product.Key))
@@ -82,7 +82,7 @@ Public Class StyleManager
         Dim oassem As Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim strRunningPath As String = System.IO.Path.GetDirectoryName(oassem.Location)
 
-        Dim strImage As String = String.Format("{0}\Images\{1}{2}.png", strRunningPath, ImageName, Common.Product.Key)
+        Dim strImage As String = Path.Combine(strRunningPath, "Images", ImageName & Common.Product.Key & ".png")
 
         Dim fs As FileStream = System.IO.File.OpenRead(strImage)
         Dim ms As New MemoryStream
@@ -115,7 +115,7 @@ Public Class StyleManager
         Dim strRunningPath As String = System.IO.Path.GetDirectoryName(oassem.Location)
 
         Dim diStyles As DirectoryInfo = New DirectoryInfo(strRunningPath & "\Styles")
-        Dim diImages As DirectoryInfo = New DirectoryInfo(strRunningPath & "\Images")
+        Dim diImages As DirectoryInfo = New DirectoryInfo(Path.Combine(strRunningPath, "Images"))
 
         Dim boolStyleAdded As Boolean = False
 
