@@ -112,7 +112,7 @@ End Class
 
 ''' <summary>
 ''' What DashboardMgr and the console have set up when a record form opens: the "local" start
-''' parameter's cloud connection, the customer's connection key, the configuration, a user and the
+''' parameter's cloud connection, the customer and its connection key, the configuration, a user and the
 ''' form's function in the loaded list; and the V4 data services the form calls, hosted on this
 ''' machine at the addresses that connection selects (one port, so the tests that host them run in
 ''' one collection). Dispose closes the services and puts the state back.
@@ -129,6 +129,7 @@ Public NotInheritable Class V4FormSession
     Private ReadOnly WasPlugin As IPluginDefinitionInterface = Common.PluginDefinition
     Private ReadOnly WasProduct As IProduct = Common.Product
     Private ReadOnly WasUser As tblUser = Common.CurrenttblUser
+    Private ReadOnly WasCustomer As CurrentCustomer = Common.CurrentCustomer
     Private ReadOnly WasContext As SynchronizationContext = SynchronizationContext.Current
     Private ReadOnly WasAutoInstall As Boolean = WindowsFormsSynchronizationContext.AutoInstall
 
@@ -142,6 +143,7 @@ Public NotInheritable Class V4FormSession
         Common.curConfiguration = New dtoConfiguration
         Common.Product = Nothing
         Common.CurrenttblUser = New tblUser With {.UserID = Guid.Empty}
+        Common.CurrentCustomer = New CurrentCustomer With {.CustomerNo = CustomerNo}
         If Not Common.LoadedFunctionList.ContainsKey(FunctionKey) Then
             Common.LoadedFunctionList.Add(FunctionKey, New FunctionInfo(FunctionName, 7, "RW", FunctionKey, FunctionInfo.FunctionTypes.Form, True, False))
         End If
@@ -172,6 +174,7 @@ Public NotInheritable Class V4FormSession
         SynchronizationContext.SetSynchronizationContext(WasContext)
         WindowsFormsSynchronizationContext.AutoInstall = WasAutoInstall
         Common.CurrenttblUser = WasUser
+        Common.CurrentCustomer = WasCustomer
         Common.Product = WasProduct
         Common.PluginDefinition = WasPlugin
         Common.curConfiguration = WasConfiguration

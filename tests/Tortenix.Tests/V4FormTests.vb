@@ -129,7 +129,7 @@ Public Class V4FormTests
         Return Session
     End Function
 
-    Private Shared Function Lookup(Of T As DataObjectLookupRowBase)(ParamArray Rows As T()) As DataObjectLookupBase(Of T)
+    Friend Shared Function Lookup(Of T As DataObjectLookupRowBase)(ParamArray Rows As T()) As DataObjectLookupBase(Of T)
         Return New DataObjectLookupBase(Of T)(Rows.ToList)
     End Function
 

@@ -35,9 +35,9 @@ Public Class V4WizardAndFormTests
         End Function
     End Class
 
-    Private Shared ReadOnly CardServices As (String, String)() = {("UserField", "Dashboard"), ("UserData", "Dashboard"), ("CacheManager", "Dashboard"), ("AuditEntry", "Dashboard"), ("DocumentManager", "Dashboard")}
+    Friend Shared ReadOnly CardServices As (String, String)() = {("UserField", "Dashboard"), ("UserData", "Dashboard"), ("CacheManager", "Dashboard"), ("AuditEntry", "Dashboard"), ("DocumentManager", "Dashboard")}
 
-    Private Shared Function OpenSession(CustomerNo As Integer, FunctionKey As String, FunctionName As String) As V4FormSession
+    Friend Shared Function OpenSession(CustomerNo As Integer, FunctionKey As String, FunctionName As String) As V4FormSession
         Dim Session As New V4FormSession(CustomerNo, FunctionKey, FunctionName)
         Common.PluginDefinition = CType(New Plugin().GetTransparentProxy, IPluginDefinitionInterface)
         Return Session
