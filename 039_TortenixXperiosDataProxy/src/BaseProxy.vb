@@ -127,6 +127,21 @@ Public MustInherit Class BaseProxy
         Return Await HttpClientActionAsync(Of ServerReplyContext)(HttpMethod.Post, _Api, ModelList)
     End Function
 
+    ' The names that the Table, TableColumn, TableColumnEnumValues and FunctionLog proxies call, on
+    ' their routes: "Table" gives "Table/GetTable", "Table/UpdateTable" and "Table/UpdateTableList".
+    Protected Friend Function GetAsync(Of T As IBaseModel)(ObjectName As String, query As String) As Task(Of ServerModelReplyContext(Of T))
+        Return GetModelAsync(Of T)($"{ObjectName}/Get{ObjectName}", query)
+    End Function
+    Protected Friend Function GetListAsync(Of T As IBaseModel)(Api As String, query As String) As Task(Of ServerModelListReplyContext(Of T))
+        Return GetModelListAsync(Of T)(Api, query)
+    End Function
+    Protected Friend Function UpdateAsync(Of T As IBaseModel)(ObjectName As String, Model As T) As Task(Of ServerReplyContext)
+        Return HttpClientActionAsync(Of ServerReplyContext)(HttpMethod.Post, $"{ObjectName}/Update{ObjectName}", Model)
+    End Function
+    Protected Friend Function UpdateListAsync(Of T As IBaseModel)(ObjectName As String, ModelList As List(Of T)) As Task(Of ServerReplyContext)
+        Return HttpClientActionAsync(Of ServerReplyContext)(HttpMethod.Post, $"{ObjectName}/Update{ObjectName}List", ModelList)
+    End Function
+
     Protected Friend Async Function ExecuteAsync(API As String, query As String) As Task(Of ServerReplyContext)
         Return Await HttpClientActionAsync(Of ServerReplyContext)(HttpMethod.Get, String.Format("{0}?{1}", API, query))
 

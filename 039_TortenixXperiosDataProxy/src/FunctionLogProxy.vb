@@ -6,7 +6,7 @@ Imports Tortenix.Xperios.Shared.DataProxy
 
 
 Public Class FunctionLogProxy
-    Inherits Tortenix.Xperios.Shared.DataProxy.TortenixBaseProxy
+    Inherits TortenixBaseProxy
 
     Public Sub New()
 

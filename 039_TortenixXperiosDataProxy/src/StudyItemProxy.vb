@@ -249,21 +249,10 @@ Public Class StudyItemProxy
     End Function
 
     ''' <summary>
-    ''' As above, on the master table when UseMasterDatabase is set, else on the local one.
-    ''' </summary>
-    Public Async Function DeleteStudyItemToSyncAsync(RecordInSync As Boolean, StudyItem As Guid, UseMasterDatabase As Boolean) As Task(Of ServerReplyContext)
-        Return Await New StudyItemProxy(UseMasterDatabase).DeleteStudyItemToSyncAsync(RecordInSync, StudyItem)
-    End Function
-
-    ''' <summary>
     ''' The list forms of the above on the master or local table as UseMasterDatabase says
-    ''' (049 StudyItemViewModelCollection.UpdateListAsync): the items' sync records written, their
-    ''' keys deleted, the items saved on the server and one item's lookup read.
+    ''' (049 StudyItemViewModelCollection.UpdateListAsync): the items' keys deleted,
+    ''' the items saved on the server and one item's lookup read.
     ''' </summary>
-    Public Async Function UpdateStudyItemListToSyncAsync(RecordInSync As Boolean, StudyItemModels As IEnumerable(Of StudyItemModel), UseMasterDatabase As Boolean) As Task(Of ServerReplyContext)
-        Return Await New StudyItemProxy(UseMasterDatabase).UpdateStudyItemListToSyncAsync(RecordInSync, StudyItemModels.ToList)
-    End Function
-
     Public Async Function DeleteStudyItemListToSyncAsync(RecordInSync As Boolean, StudyItems As List(Of Guid), UseMasterDatabase As Boolean) As Task(Of ServerReplyContext)
         Return Await New StudyItemProxy(UseMasterDatabase).DeleteStudyItemListToSyncAsync(RecordInSync, StudyItems)
     End Function
@@ -512,3 +501,22 @@ Public Class StudyItemProxy
 #End Region
 
 End Class
+
+''' <summary>
+''' The master-or-local forms of the two names that the sync looks up by name on the proxy (054
+''' ProxyHelper: UpdateStudyItemListToSyncAsync, DeleteStudyItemToSyncAsync), which must stand there
+''' once: on the master table when UseMasterDatabase is set, else on the local one (049's callers).
+''' </summary>
+Public Module StudyItemProxyExtensions
+
+    <System.Runtime.CompilerServices.Extension>
+    Public Async Function DeleteStudyItemToSyncAsync(Proxy As StudyItemProxy, RecordInSync As Boolean, StudyItem As Guid, UseMasterDatabase As Boolean) As Task(Of ServerReplyContext)
+        Return Await New StudyItemProxy(UseMasterDatabase).DeleteStudyItemToSyncAsync(RecordInSync, StudyItem)
+    End Function
+
+    <System.Runtime.CompilerServices.Extension>
+    Public Async Function UpdateStudyItemListToSyncAsync(Proxy As StudyItemProxy, RecordInSync As Boolean, StudyItemModels As IEnumerable(Of StudyItemModel), UseMasterDatabase As Boolean) As Task(Of ServerReplyContext)
+        Return Await New StudyItemProxy(UseMasterDatabase).UpdateStudyItemListToSyncAsync(RecordInSync, StudyItemModels.ToList)
+    End Function
+
+End Module

@@ -11,7 +11,7 @@ Imports Tortenix.Core.DataEnums
 ''' endpoints.
 ''' </summary>
 Public Class TableColumnProxy
-    Inherits Tortenix.Xperios.Shared.DataProxy.TortenixBaseProxy
+    Inherits TortenixBaseProxy
     Public Sub New()
         MyBase.New()
     End Sub

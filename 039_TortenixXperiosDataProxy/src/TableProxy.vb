@@ -10,7 +10,7 @@ Imports Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 ''' The proxy class for working with the Table Model class.
 ''' </summary>
 Public Class TableProxy
-    Inherits Tortenix.Xperios.Shared.DataProxy.TortenixBaseProxy
+    Inherits TortenixBaseProxy
 
 
     Public Sub New()

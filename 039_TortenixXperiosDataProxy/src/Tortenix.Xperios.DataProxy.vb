@@ -5,7 +5,7 @@ Imports Tortenix.Xperios.Shared.DataProxy
 Imports System.Data.Common
 
 Public Class TableColumnEnumValuesProxy
-	Inherits Tortenix.Xperios.Shared.DataProxy.TortenixBaseProxy
+	Inherits TortenixBaseProxy
 	Public Sub New()
 		
 	End Sub
