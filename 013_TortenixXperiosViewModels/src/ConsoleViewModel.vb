@@ -1023,6 +1023,10 @@ Partial Public Class ConsoleViewModel
 				' toolbar is built inline.
 				DisplayContainerViewModel.SetMainPanel(CType(myPanel, IDisplayPanelChild), RecordCardVM, SelectedMenuItem.ItemKey)
 				RecordCardVM.SetRootViewModel(RecordCardVM)
+				' Its parts are made as a chosen row's card's are (DisplayContainerViewModel.SelectRecordCardAsync):
+				' its toolbar asks them at once (the service type's message content manager).
+				RecordCardVM.DefineDependantViewModels()
+				RecordCardVM.InitialiseViewModel()
 				RecordCardVM.ToolbarCoordinator.RefreshToolbarInline()
 				' A list that fails to load is left empty; its error is shown as the console's other loads show theirs.
 				Task.Run(Async Function()

@@ -18,7 +18,7 @@ Partial Public Class StudyViewModel
     Private m_ServiceType_ServiceTypeLK As LKServiceTypeViewModel
     Private m_VATCode_VATCodeLK As LKVATCodeViewModel
     Private m_PupilActivityLoaded As Boolean
-    Private m_StudyMemberViewModelCollection As StudyMemberViewModelCollection
+    Private m_StudyMemberViewModelCollection As PupilActivityViewModelCollection
     Private m_IncomeAnalysisData As ChartDataViewModel
     Private m_MemberAnalysisData As ChartDataViewModel
     Private m_ShowIncomeAnalysisChart As Boolean

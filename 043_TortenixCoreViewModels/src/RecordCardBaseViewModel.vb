@@ -877,8 +877,12 @@ Partial Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBase
                 Return Reply.ToCommandReplyContext(True)
             Case "AddRecord"
                 ' A card the console shows before any row of its list is chosen has only its initial menu: it
-                ' is set up as the container sets up a chosen row's card (its parts, its toolbar) first.
-                If Not RecordCardInitialised Then RecordCardViewModelCreate(Nothing, MenuItem)
+                ' is set up as the container sets up a chosen row's card (its parts, its toolbar, its data
+                ' load) first.
+                If Not RecordCardInitialised Then
+                    RecordCardViewModelCreate(Nothing, MenuItem)
+                    Await InitialiseDataloadAsync()
+                End If
                 ' Add answers False where no new record was made (the user kept the changed one, or the
                 ' card refused its defaults); the toolbar shows that failure.
                 If Await AddAsync() Then Return New CommandReplyContext(True)

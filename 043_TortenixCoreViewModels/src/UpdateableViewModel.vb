@@ -170,7 +170,7 @@ Partial Public MustInherit Class UpdateableViewModel
   End Property
 
 
-  Private m_ToolBarItems As Object = New List(Of ToolBarItem)
+  Private m_ToolBarItems As Object = New NotifyingList(Of ToolBarItem)
   Public Overridable Property ToolBarItems As List(Of ToolBarItem) Implements IUpdateableViewModel.ToolBarItems
     Get
       Return CType(m_ToolBarItems, List(Of ToolBarItem))
