@@ -28,7 +28,8 @@ Partial Public Class DataServer
         union all select Debtor, InvoiceTransID, TransDate, TransValue from tblDLJournal where RecordDeleted = 0) "
     Private Shared ReadOnly LedgerTables As String() = {"DLInvoice", "DLAdjustment", "DLReceipt", "DLRefund", "DLRefundLine", "DLJournal", "Contact", "Debtor"}
     ' The debtor's name as the ledger shows it: an individual's last name, else the contact's name.
-    Private Const DebtorName As String = "iif(c.Individual = 1, c.LastName, c.ContactName) ContactName, c.FirstName"
+    Private Const LedgerName As String = "iif(c.Individual = 1, c.LastName, c.ContactName)"
+    Private Const DebtorName As String = LedgerName & " ContactName, c.FirstName"
     Private Const InvoiceStatusDsc As String = "case i.Status when 'D' then 'Disputed' when 'N' then 'Normal' when 'P' then 'Pending' when 'R' then 'Review' end InvoiceStatusDsc"
     ' An invoice's outstanding value up to ToDate: its own value and the ledger rows allocated to it;
     ' PaidValue is what those rows took off it. ScheduledPaymentValue: its schedule's pending lines.
@@ -40,7 +41,7 @@ Partial Public Class DataServer
         select i.TransID, i.TransNo, i.TransDate, i.TransValue, i.PaidValue, i.InvoiceHeading, i.Debtor, " & DebtorName & ", i.ScheduledPaymentValue, " & InvoiceStatusDsc
     Private Const OutstandingWhere As String = " where i.OutstandingValue <> 0 and (@IncludeScheduledPaymentDebt = 1 or i.ScheduledPaymentValue < i.OutstandingValue)"
     ' A card schedule's line with its card and card holder (the schedule's debtor), of an active schedule.
-    Private Const CardHolder As String = "l.Amount, p.CardTransRef, p.CustomerRef, c.Title, c.LastName, c.FirstName, c.AddressLine1, c.AddressLine2, c.Town, c.County, c.PostCode, c.LandLine1,
+    Private Const CardHolder As String = "l.Amount, p.CardTransRef, p.CustomerRef, c.Title, " & LedgerName & " LastName, c.FirstName, c.AddressLine1, c.AddressLine2, c.Town, c.County, c.PostCode, c.LandLine1,
         p.CardType, p.Last4Digits, l.Attempts, l.DueDate, p.Expires, l.ScheduleDate from tblPaymentScheduleLine l join tblPaymentSchedule p on p.PaymentSchedule = l.PaymentSchedule and p.RecordDeleted = 0
         join tblContact c on c.ContactID = p.Debtor"
     Private Const CardHolderWhere As String = " where l.RecordDeleted = 0 and p.Status = 'A' and p.CardAttached = 1"
@@ -55,7 +56,7 @@ Partial Public Class DataServer
         {"BIQuery_DLInvoiceOutstanding", New ReportQuery With {.Tables = LedgerTables.Concat({"PaymentScheduleLine"}).ToArray, .Sql = Outstanding & "
             from Invoice i join tblContact c on c.ContactID = i.Debtor" & OutstandingWhere & " order by ContactName, c.FirstName, i.TransNo"}},
         {"BIQuery_DLInvoiceOutstandingDetailed", New ReportQuery With {.Tables = LedgerTables.Concat({"PaymentScheduleLine", "DLInvoiceLine", "LedgerCode", "ServiceType", "Department"}).ToArray, .Sql = Outstanding & ",
-                n.GoodsValue + n.VATValue LineValue, n.Narrative, s.ServiceTypeDsc, k.LedgerCodeDsc, k.LedgerCodeRef, t.DepartmentDsc
+                n.GoodsValue + n.VATValue LineValue, round(i.PaidValue * (n.GoodsValue + n.VATValue) / i.TransValue, 2) LinePaidValue, n.Narrative, s.ServiceTypeDsc, k.LedgerCodeDsc, k.LedgerCodeRef, t.DepartmentDsc
             from Invoice i join tblContact c on c.ContactID = i.Debtor join tblDLInvoiceLine n on n.TransID = i.TransID and n.RecordDeleted = 0
             left join tblServiceType s on s.ServiceType = n.ServiceType left join tblLedgerCode k on k.LedgerCode = n.LedgerCode left join tblDepartment t on t.Department = s.Department" &
             OutstandingWhere & " order by ContactName, c.FirstName, i.TransNo, n.TransLineNo"}},
@@ -92,18 +93,18 @@ Partial Public Class DataServer
             left join tblPaymentSchedule p on p.PaymentSchedule = l.PaymentSchedule left join tblContact c on c.ContactID = ifnull(i.Debtor, p.Debtor) left join tblDebtor d on d.Debtor = c.ContactID
             where t.RecordDeleted = 0 and t.Status = 'S' and t.TransDate >= @FromDate and t.TransDate < @ToDate order by t.TransDate"}},
         {"BIQuery_ListCardTransactions", New ReportQuery With {.Tables = LedgerTables.Concat({"CardTransaction", "DLInvoiceLine", "ServiceType", "ActivityRate", "LedgerCode"}).ToArray, .Sql = "
-            select t.CardTransaction, t.TransDate, i.OrderNo ApplicationRef, c.Title DebtorTitle, c.FirstName DebtorFirstName, c.LastName DebtorLastName, p.FirstName PupilFirstName, p.LastName PupilLastName,
+            select t.CardTransaction, t.TransDate, i.OrderNo ApplicationRef, c.Title DebtorTitle, c.FirstName DebtorFirstName, " & LedgerName & " DebtorLastName, p.FirstName PupilFirstName, p.LastName PupilLastName,
                 s.ServiceTypeDsc ActivityTypeDsc, a.ActivityRateDsc ActivityDsc, k.LedgerCodeRef BudgetCode, t.TransValue Payment, n.GoodsValue + n.VATValue LineValue, i.TransValue, t.CardTransRef PaymentTransactionRef
             from tblCardTransaction t left join tblDLInvoice i on i.TransID = t.InvoiceTransID left join tblContact c on c.ContactID = i.Debtor
             left join tblDLInvoiceLine n on n.TransID = i.TransID and n.RecordDeleted = 0 left join tblContact p on p.ContactID = n.PupilID left join tblServiceType s on s.ServiceType = n.ServiceType
             left join tblActivityRate a on a.ActivityRate = n.ActivityRate left join tblLedgerCode k on k.LedgerCode = n.LedgerCode
             where t.RecordDeleted = 0 and t.Status = 'S' and t.TransDate >= @FromDate and t.TransDate < @ToDate order by t.TransDate, n.TransLineNo"}},
         {"BIQuery_PaymentScheduleDuePayments", New ReportQuery With {.Tables = {"PaymentSchedule", "PaymentScheduleLine", "Contact"}, .Sql = "
-            select " & CardHolder & CardHolderWhere & " and l.Status = 'P' and date(l.ScheduleDate) = date(@ScheduleDate) order by c.LastName, c.FirstName"}},
+            select " & CardHolder & CardHolderWhere & " and l.Status = 'P' and date(l.ScheduleDate) = date(@ScheduleDate) order by LastName, c.FirstName"}},
         {"BIQuery_CardFailedScheduled", New ReportQuery With {.Tables = {"PaymentSchedule", "PaymentScheduleLine", "Contact", "CardTransaction"}, .Sql = "
             select t.StatusDetail, t.TransDate, " & CardHolder & "
             left join tblCardTransaction t on t.CardTransaction = (select x.CardTransaction from tblCardTransaction x where x.PaymentScheduleLine = l.PaymentScheduleLine and x.RecordDeleted = 0 order by x.TransDate desc limit 1)" &
-            CardHolderWhere & " and l.Status = 'F' order by c.LastName, c.FirstName"}},
+            CardHolderWhere & " and l.Status = 'F' order by LastName, c.FirstName"}},
         {"BIQuery_PrintUsers", New ReportQuery With {.Tables = {"User", "Contact", "Teacher"}, .Sql = "
             select c.FirstName, c.LastName, c.Email from tblUser u join tblContact c on c.ContactID = u.UserID
             where u.RecordDeleted = 0 and (@JobRole = '" & Guid.Empty.ToString & "' or u.UserID in (select TeacherID from tblTeacher where JobRole = @JobRole and RecordDeleted = 0))
