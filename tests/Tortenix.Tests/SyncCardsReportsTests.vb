@@ -204,7 +204,7 @@ Public Class SyncCardsReportsTests
             Dim Card As Object = Await OpenCardAsync(Console, Entry(0), Entry(1))
             Await UntilAsync(Function() Card.ToolbarCoordinator.CallList.Count = 0, Entry(1) & "'s toolbar was not shown")
             Await ToolbarAsync(Card, "AddRecord")
-            Assert.True(Card.ItemModel.IsAdded, Entry(1) & ": " & String.Join("; ", Answers.Errors))
+            Assert.True(Card.ItemModel IsNot Nothing AndAlso Card.ItemModel.IsAdded, Entry(1) & ": " & String.Join("; ", Answers.Errors))
             CallByName(Card, Entry(2), CallType.Let, "New " & Entry(1))
             If Entry(1) = "ServiceType" Then
                 Card.FromEmail = "office@fenwick.example"
