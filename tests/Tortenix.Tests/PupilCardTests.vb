@@ -18,115 +18,23 @@ Imports Xunit
 ''' </summary>
 <Collection("LocalDatabase")>
 Public Class PupilCardTests
-    Inherits XperiosStandInTests
-    Implements IDisposable
-
-    Private ReadOnly ZendevioID As Guid = Guid.NewGuid
-    Private ReadOnly UIThreadContext As Threading.SynchronizationContext = Bootstrapper.UIThread_Context
-    Private ReadOnly Answers As New FolderPlatform
+    Inherits XperiosConsoleStandInTests
 
     Public Sub New()
-        MyBase.New("pupil", 800000)
-        Answers.DataFolder = Path.Combine(Folder, "cache")
-        Directory.CreateDirectory(Answers.DataFolder)
-        Bootstrapper.PlatformHelper = CType(Answers.GetTransparentProxy(), IPlatformHelper)
-        Bootstrapper.Bind(Of Tortenix.Core.ICommandFactory)(New TestCommands)
-        Bootstrapper.Bind(Of Tortenix.Xperios.Core.ICommandFactory)(New TestCommands)
-        Bootstrapper.Bind(Of IViewLoader)(CType(New MenuItemViews().GetTransparentProxy(), IViewLoader))
-        Bootstrapper.ZendevioAuthentication = New SignIn.ZendevioAuthentication With {
-            .SignInUser = New SignIn.ZendevioClaim With {.ZendevioID = ZendevioID, .Email = "j.hale@birch.example", .FirstName = "Jo", .Surname = "Hale", .ZendevioRole = "User"}}
-        XperiosViewModel.CurrentCustomerModel = Nothing
-        XperiosViewModel.CurrentUserModel = Nothing
-        XperiosViewModel.CurrentConfiguration = Nothing
-        XperiosViewModel.WebView2Version = "130.0.0.0"
-        ' The UI thread's context (WPF's dispatcher in the program), which the list's typed filter posts to.
-        Bootstrapper.UIThread_Context = New Threading.SynchronizationContext
-    End Sub
-
-    Public Shadows Sub Dispose() Implements IDisposable.Dispose
-        Bootstrapper.ZendevioAuthentication = Nothing
-        Bootstrapper.UIThread_Context = UIThreadContext
-        MyBase.Dispose()
+        MyBase.New("pupil", 800000, "j.hale@birch.example", "Jo", "Hale")
     End Sub
 
     ''' <summary>
-    ''' The customer with the signed-in user's association, the user with read and write on the
-    ''' contact card, its configuration and two genders; then winSplash's start with the one database
-    ''' (the pick, the console, the first sync that builds the menu), the sync loop stopped after it.
+    ''' The console started with the user's read and write on the contact card, the configuration and
+    ''' two genders, and the cache's every table made.
     ''' </summary>
-    Private Async Function StartConsoleAsync() As Task(Of ConsoleViewModel)
-        Dim Stored As New CustomerModel With {.CustomerNo = 800101, .APIKey0 = Guid.NewGuid, .DatabaseMinorVersion = 12, .Status = CustomerModel.StatusEnum.Configured}
-        Stored.ContactModel.ContactID = Stored.CustomerID
-        Stored.ContactModel.ContactName = "Birch Music Service"
-        Using Proxy As New ContactProxy(True)
-            Assert.True((Await Proxy.UpdateContactModelAsync(Stored.ContactModel)).Success)
-        End Using
-        Using Proxy As New CustomerProxy(True)
-            Assert.True((Await Proxy.UpdateCustomerModelAsync(Stored)).Success)
-        End Using
-        Using Proxy As New CustomerAssociationProxy(True)
-            Assert.True((Await Proxy.UpdateCustomerAssociationModelAsync(New CustomerAssociationModel With {.CustomerID = Stored.CustomerID, .ZendevioID = ZendevioID})).Success)
-        End Using
-        Dim Key = Stored.APIKey0.ToString.ToUpper
-        Dim User As New UserModel With {.LicenceAllocated = True, .Theme = "Blue"}
-        User.ContactModel.ContactName = "Jo Hale"
-        User.ContactModel.ZendevioContactID = ZendevioID
-        Using Proxy As New ContactProxy(Key)
-            Assert.True((Await Proxy.UpdateContactModelAsync(User.ContactModel)).Success)
-        End Using
-        Using Proxy As New UserProxy(Key)
-            Assert.True((Await Proxy.UpdateUserModelAsync(User)).Success)
-        End Using
-        Using Proxy As New ConfigurationProxy(Key)
-            Assert.True((Await Proxy.UpdateConfigurationModelAsync(New ConfigurationModel With {.BusinessName = "Birch Music Service"})).Success)
-        End Using
-        Dim Group = Guid.NewGuid
-        Using Proxy As New UserRightProxy(Key)
-            Assert.True((Await Proxy.UpdateUserRightModelAsync(New UserRightModel With {.UserID = User.UserID, .UserGroup = Group})).Success)
-        End Using
-        Using Proxy As New UserGroupRightProxy(Key)
-            Assert.True((Await Proxy.UpdateUserGroupRightModelAsync(New UserGroupRightModel With {.UserGroup = Group, .FunctionKey = "Contact", .ReadAccess = True, .WriteAccess = True})).Success)
-        End Using
-        Using Proxy As New GenderProxy(Key)
-            Assert.True((Await Proxy.UpdateGenderModelListAsync(New List(Of GenderModel) From {New GenderModel With {.GenderDsc = "Female"}, New GenderModel With {.GenderDsc = "Male"}})).Success)
-        End Using
-
-        Dim Manager = XperiosViewModel.DatabaseManagerViewModel
-        Dim Console = CType(XperiosViewModel.ConsoleViewModel, ConsoleViewModel)
-        Assert.True((Await Manager.InitialiseDatabaseManagerViewModelAsync()).Success)
-        Assert.True((Await Manager.ValidateDataConnectionAsync()).Success)
-        Assert.True((Await Console.InitialiseConsoleViewModelAsync()).Success)
-        Dim Built As New TaskCompletionSource(Of Boolean)
-        AddHandler Console.PropertyChanged, Sub(Sender, e) If e.PropertyName = NameOf(Console.HamburgerMenuItems) Then Built.TrySetResult(True)
-        LocalDatabase.CancellationTokenSource = New Threading.CancellationTokenSource
-        Dim Syncing = Manager.ManageDatabaseSyncAsync(Sub(TableName, TableProgress, SyncProgress, Complete)
-                                                      End Sub)
-        Assert.Same(Built.Task, Await Task.WhenAny(Built.Task, Syncing, Task.Delay(TimeSpan.FromSeconds(90))))
-        LocalDatabase.CancellationTokenSource.Cancel()
-        Manager.AbortWorkerProcesses = True
-        Await Task.WhenAny(Syncing)
-        ' A customer's database holds every table, empty ones too, and the first sync makes each in the
-        ' cache from the server's full list; the stand-in makes a table only once it is used, so the
-        ' cache's tables are made here as that sync makes them (DatabaseManagerViewModel.ValidateTable).
-        For Each Proxy In GetType(ContactProxy).Assembly.GetTypes().Where(Function(t) t.GetMethod("ValidateLocalTable", Type.EmptyTypes) IsNot Nothing AndAlso t.GetConstructor(Type.EmptyTypes) IsNot Nothing)
-            Dim Made = CType(Proxy.GetMethod("ValidateLocalTable", Type.EmptyTypes).Invoke(Activator.CreateInstance(Proxy), Nothing), ServerReplyContext)
-            Assert.True(Made.Success, Proxy.Name & ": " & Made.ErrorContext?.Message)
-        Next
-        Return Console
-    End Function
-
-    Private Shared Async Function UntilAsync(Condition As Func(Of Boolean), What As String) As Task
-        Dim Deadline = Date.Now.AddSeconds(30)
-        Do Until Condition()
-            Assert.True(Date.Now < Deadline, What)
-            Await Task.Delay(50)
-        Loop
-    End Function
-
-    ''' <summary>Presses a toolbar button of the card and waits until its command has run.</summary>
-    Private Shared Async Function ToolbarAsync(Card As IRecordCardBaseViewModel, Key As String) As Task
-        CType(Card.MenuBarButtonCommand, Action(Of Object))(Key)
-        Await UntilAsync(Function() Not CType(Card, BaseViewModel).ExecutingCommand, Key & " did not finish")
+    Private Overloads Function StartConsoleAsync() As Task(Of ConsoleViewModel)
+        Return StartConsoleAsync(New ConfigurationModel With {.BusinessName = "Birch Music Service"},
+            Async Function(Key)
+                Using Proxy As New GenderProxy(Key)
+                    Assert.True((Await Proxy.UpdateGenderModelListAsync(New List(Of GenderModel) From {New GenderModel With {.GenderDsc = "Female"}, New GenderModel With {.GenderDsc = "Male"}})).Success)
+                End Using
+            End Function, True, "Contact")
     End Function
 
     ''' <summary>
@@ -185,18 +93,5 @@ Public Class PupilCardTests
             Assert.Empty((Await Proxy.GetPupilModelListAsync()).ModelList)
         End Using
     End Function
-
-    ''' <summary>The platform stand-in that also names the data folder.</summary>
-    Private Class FolderPlatform
-        Inherits TestPlatform
-
-        Public DataFolder As String
-
-        Public Overrides Function Invoke(Message As IMessage) As IMessage
-            Dim Method = CType(Message, IMethodCallMessage)
-            If Method.MethodName = NameOf(IPlatformHelper.ApplicationDataFolder) Then Return New ReturnMessage(DataFolder, Nothing, 0, Method.LogicalCallContext, Method)
-            Return MyBase.Invoke(Message)
-        End Function
-    End Class
 
 End Class

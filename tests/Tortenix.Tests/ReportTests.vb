@@ -16,21 +16,6 @@ Public Class ReportTests
         MyBase.New("reports", 860000)
     End Sub
 
-    ''' <summary>
-    ''' The report is displayed, with no error shown; each page's lines as the page shows them
-    ''' (the labels of one line, left to right, joined by " | ").
-    ''' </summary>
-    Private Async Function DisplayAsync(Report As ReportBaseViewModel) As Task(Of List(Of String))
-        Assert.True(Await Report.PreviewReportAsync(), String.Join(" | ", Platform.Errors))
-        Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
-        Dim Workspace = Report.InsightViewModel.InsightWorkspaceViewModels.OfType(Of InsightWorkspaceDataViewModel).Single()
-        Dim Document = Workspace.InsightDocumentViewModelList.OfType(Of InsightDocumentReportViewModel).Single()
-        Return Document.InsightDocumentDataList.SelectMany(Function(d) d.InsightRenderDocument.Pages).
-            SelectMany(Function(p) p.Children.OfType(Of InsightRenderLabel).Where(Function(l) Not String.IsNullOrEmpty(l.Text)).
-                GroupBy(Function(l) l.Top).OrderBy(Function(g) g.Key).
-                Select(Function(g) String.Join(" | ", g.OrderBy(Function(l) l.Left).Select(Function(l) l.Text)))).ToList()
-    End Function
-
     Private Shared Async Function StoreDebtorAsync(Name As String) As Task(Of Guid)
         Dim Contact As New ContactModel With {.ContactName = Name, .LastName = Name, .Individual = True, .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategoryDebtor}
         Using Proxy As New ContactProxy
@@ -66,7 +51,7 @@ Public Class ReportTests
         End Using
 
         Dim Report As New rptDebtorBalancesViewModel With {.ToDate = Date.Today}
-        Dim Lines = Await DisplayAsync(Report)
+        Dim Lines = Await DisplayAsync(Platform, Report)
 
         ' The title, the two lines of headings, then one debtor: Marsh's row (its balance on the row's
         ' second line, under Balance); Reid owes nothing. The page's foot names the definition.
@@ -93,7 +78,7 @@ Public Class ReportTests
                 New ActivityModel With {.Activity = Guid.NewGuid, .ActivityDsc = "Viol", .ActivityGroup = Strings.ActivityGroup, .Archive = True}})).Success)
         End Using
 
-        Dim Lines = Await DisplayAsync(New rptActivityHierarchyViewModel)
+        Dim Lines = Await DisplayAsync(Platform, New rptActivityHierarchyViewModel)
 
         ' The archived activity is left out.
         Assert.Equal({"Activity Hierarchy Report", "TeacherActivityTypeDsc | ActivityGroupDsc | ActivityDsc",

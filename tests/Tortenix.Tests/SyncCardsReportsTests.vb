@@ -18,109 +18,18 @@ Imports Xunit
 ''' </summary>
 <Collection("LocalDatabase")>
 Public Class SyncCardsReportsTests
-    Inherits XperiosStandInTests
-    Implements IDisposable
-
-    Private ReadOnly ZendevioID As Guid = Guid.NewGuid
-    Private ReadOnly UIThreadContext As Threading.SynchronizationContext = Bootstrapper.UIThread_Context
-    Private ReadOnly Answers As New FolderPlatform
+    Inherits XperiosConsoleStandInTests
 
     Public Sub New()
-        MyBase.New("issue38", 880000)
-        Answers.DataFolder = Path.Combine(Folder, "cache")
-        Directory.CreateDirectory(Answers.DataFolder)
-        Bootstrapper.PlatformHelper = CType(Answers.GetTransparentProxy(), IPlatformHelper)
-        Bootstrapper.Bind(Of Tortenix.Core.ICommandFactory)(New TestCommands)
-        Bootstrapper.Bind(Of Tortenix.Xperios.Core.ICommandFactory)(New TestCommands)
-        Bootstrapper.Bind(Of IViewLoader)(CType(New MenuItemViews().GetTransparentProxy(), IViewLoader))
-        Bootstrapper.Bind(Of Func(Of IUpdateableViewModel, IImageManagerViewModel))(Function(Parent) New ImageManagerViewModel(Parent))
-        Bootstrapper.ZendevioAuthentication = New SignIn.ZendevioAuthentication With {
-            .SignInUser = New SignIn.ZendevioClaim With {.ZendevioID = ZendevioID, .Email = "r.lane@fenwick.example", .FirstName = "Rae", .Surname = "Lane", .ZendevioRole = "User"}}
-        XperiosViewModel.WebView2Version = "130.0.0.0"
-        Bootstrapper.UIThread_Context = New Threading.SynchronizationContext
-    End Sub
-
-    Public Shadows Sub Dispose() Implements IDisposable.Dispose
-        Bootstrapper.ZendevioAuthentication = Nothing
-        Bootstrapper.UIThread_Context = UIThreadContext
-        MyBase.Dispose()
+        MyBase.New("issue38", 880000, "r.lane@fenwick.example", "Rae", "Lane")
     End Sub
 
     ''' <summary>
-    ''' The customer with the signed-in user's association, and in its database the user with read and
-    ''' write on the cards named, the configuration (all modules) and the rows Store writes; then
-    ''' winSplash's start with the one database (the pick, the console, the first sync of the new cache,
-    ''' which builds the menu), the sync loop stopped after it.
+    ''' The console started with the user's read and write on the cards named, the configuration (all
+    ''' modules) and the rows Store writes.
     ''' </summary>
-    Private Async Function StartConsoleAsync(Store As Func(Of String, Task), ParamArray FunctionKeys As String()) As Task(Of ConsoleViewModel)
-        Dim Stored As New CustomerModel With {.CustomerNo = 880101, .APIKey0 = Guid.NewGuid, .DatabaseMinorVersion = 12, .Status = CustomerModel.StatusEnum.Configured}
-        Stored.ContactModel.ContactID = Stored.CustomerID
-        Stored.ContactModel.ContactName = "Fenwick Music Service"
-        Using Proxy As New ContactProxy(True)
-            Assert.True((Await Proxy.UpdateContactModelAsync(Stored.ContactModel)).Success)
-        End Using
-        Using Proxy As New CustomerProxy(True)
-            Assert.True((Await Proxy.UpdateCustomerModelAsync(Stored)).Success)
-        End Using
-        Using Proxy As New CustomerAssociationProxy(True)
-            Assert.True((Await Proxy.UpdateCustomerAssociationModelAsync(New CustomerAssociationModel With {.CustomerID = Stored.CustomerID, .ZendevioID = ZendevioID})).Success)
-        End Using
-        Dim Key = Stored.APIKey0.ToString.ToUpper
-        Dim User As New UserModel With {.LicenceAllocated = True, .Theme = "Blue"}
-        User.ContactModel.ContactName = "Rae Lane"
-        User.ContactModel.ZendevioContactID = ZendevioID
-        Using Proxy As New ContactProxy(Key)
-            Assert.True((Await Proxy.UpdateContactModelAsync(User.ContactModel)).Success)
-        End Using
-        Using Proxy As New UserProxy(Key)
-            Assert.True((Await Proxy.UpdateUserModelAsync(User)).Success)
-        End Using
-        Using Proxy As New ConfigurationProxy(Key)
-            Assert.True((Await Proxy.UpdateConfigurationModelAsync(New ConfigurationModel With {.BusinessName = "Fenwick Music Service", .Modules = &HFFFF, .StartAcademicYearMonth = 9, .NoOfTerms = 3})).Success)
-        End Using
-        Dim Group = Guid.NewGuid
-        Using Proxy As New UserRightProxy(Key)
-            Assert.True((Await Proxy.UpdateUserRightModelAsync(New UserRightModel With {.UserID = User.UserID, .UserGroup = Group})).Success)
-        End Using
-        Using Proxy As New UserGroupRightProxy(Key)
-            For Each FunctionKey In FunctionKeys
-                Assert.True((Await Proxy.UpdateUserGroupRightModelAsync(New UserGroupRightModel With {.UserGroup = Group, .FunctionKey = FunctionKey, .ReadAccess = True, .WriteAccess = True})).Success)
-            Next
-        End Using
-        If Store IsNot Nothing Then Await Store(Key)
-        XperiosViewModel.CurrentCustomerModel = Nothing
-        XperiosViewModel.CurrentUserModel = Nothing
-        XperiosViewModel.CurrentConfiguration = Nothing
-
-        Dim Manager = XperiosViewModel.DatabaseManagerViewModel
-        Dim Console = CType(XperiosViewModel.ConsoleViewModel, ConsoleViewModel)
-        Assert.True((Await Manager.InitialiseDatabaseManagerViewModelAsync()).Success)
-        Assert.True((Await Manager.ValidateDataConnectionAsync()).Success)
-        Assert.True((Await Console.InitialiseConsoleViewModelAsync()).Success)
-        Dim Built As New TaskCompletionSource(Of Boolean)
-        AddHandler Console.PropertyChanged, Sub(Sender, e) If e.PropertyName = NameOf(Console.HamburgerMenuItems) Then Built.TrySetResult(True)
-        LocalDatabase.CancellationTokenSource = New Threading.CancellationTokenSource
-        Dim Syncing = Manager.ManageDatabaseSyncAsync(Sub(TableName, TableProgress, SyncProgress, Complete)
-                                                      End Sub)
-        Assert.Same(Built.Task, Await Task.WhenAny(Built.Task, Syncing, Task.Delay(TimeSpan.FromSeconds(90))))
-        LocalDatabase.CancellationTokenSource.Cancel()
-        Manager.AbortWorkerProcesses = True
-        Await Task.WhenAny(Syncing)
-        Return Console
-    End Function
-
-    Private Shared Async Function UntilAsync(Condition As Func(Of Boolean), What As String) As Task
-        Dim Deadline = Date.Now.AddSeconds(30)
-        Do Until Condition()
-            Assert.True(Date.Now < Deadline, What)
-            Await Task.Delay(50)
-        Loop
-    End Function
-
-    ''' <summary>Presses a toolbar button of the card and waits until its command has run.</summary>
-    Private Shared Async Function ToolbarAsync(Card As IRecordCardBaseViewModel, Key As String) As Task
-        CType(Card.MenuBarButtonCommand, Action(Of Object))(Key)
-        Await UntilAsync(Function() Not CType(Card, BaseViewModel).ExecutingCommand, Key & " did not finish")
+    Private Overloads Function StartConsoleAsync(Store As Func(Of String, Task), MakeEveryTable As Boolean, ParamArray FunctionKeys As String()) As Task(Of ConsoleViewModel)
+        Return StartConsoleAsync(New ConfigurationModel With {.BusinessName = "Fenwick Music Service", .Modules = &HFFFF, .StartAcademicYearMonth = 9, .NoOfTerms = 3}, Store, MakeEveryTable, FunctionKeys)
     End Function
 
     ''' <summary>
@@ -159,7 +68,7 @@ Public Class SyncCardsReportsTests
                 Using Proxy As New SyncCacheManagerProxy With {.APIKey = Key}
                     Listed = (Await Proxy.GetCacheChangedListAsync(New Date(2000, 1, 1), True)).ReplyObject.CacheList.Select(Function(t) t.TableName).ToList()
                 End Using
-            End Function)
+            End Function, False)
 
         Assert.Empty(Console.ListNotifications.Where(Function(n) n.NotificationType = Tortenix.Xperios.Core.TortenixCoreEnums.NotificationTypeEnum.Error_Notification).Select(Function(n) n.NotificationDsc))
         Assert.Empty(Answers.Errors)
@@ -192,12 +101,7 @@ Public Class SyncCardsReportsTests
                 Using Proxy As New ServiceTypeProxy(Key)
                     Assert.True((Await Proxy.UpdateServiceTypeModelAsync(New ServiceTypeModel With {.ServiceTypeDsc = "Short Courses", .ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.StudyCategoryType})).Success)
                 End Using
-            End Function, "AcademicYear", "ActivityRate", "Prospectus", "ServiceType", "Study")
-        ' The stand-in makes a table only once it is used; the cache's tables are made as the first sync
-        ' makes a customer's (DatabaseManagerViewModel.ValidateTable).
-        For Each Proxy In GetType(ContactProxy).Assembly.GetTypes().Where(Function(t) t.GetMethod("ValidateLocalTable", Type.EmptyTypes) IsNot Nothing AndAlso t.GetConstructor(Type.EmptyTypes) IsNot Nothing)
-            Proxy.GetMethod("ValidateLocalTable", Type.EmptyTypes).Invoke(Activator.CreateInstance(Proxy), Nothing)
-        Next
+            End Function, True, "AcademicYear", "ActivityRate", "Prospectus", "ServiceType", "Study")
 
         For Each Entry In {({"Setup", "AcademicYear", "AcademicYearDsc"}), ({"Setup", "ActivityRate", "ActivityRateDsc"}), ({"Tuition", "Prospectus", "ProspectusDsc"}), ({"Tuition", "ServiceType", "ServiceTypeDsc"}), ({"Studies", "Study", "StudyDsc"})}
             Answers.Clear()
@@ -235,21 +139,6 @@ Public Class SyncCardsReportsTests
         Using Proxy As New StudyProxy
             Assert.Equal("NEW-1", Assert.Single((Await Proxy.GetStudyModelListAsync()).ModelList).StudyCode)
         End Using
-    End Function
-
-    ''' <summary>
-    ''' The report is displayed as its screen's Display Report shows it (as ReportTests does), with no
-    ''' error shown; each page's lines as the page shows them (a line's labels, left to right).
-    ''' </summary>
-    Private Async Function DisplayAsync(Report As ReportBaseViewModel) As Task(Of List(Of String))
-        Assert.True(Await Report.PreviewReportAsync(), String.Join(" | ", Answers.Errors))
-        Assert.True(Answers.Errors.IsEmpty, String.Join(" | ", Answers.Errors))
-        Dim Workspace = Report.InsightViewModel.InsightWorkspaceViewModels.OfType(Of InsightWorkspaceDataViewModel).Single()
-        Dim Document = Workspace.InsightDocumentViewModelList.OfType(Of InsightDocumentReportViewModel).Single()
-        Return Document.InsightDocumentDataList.SelectMany(Function(d) d.InsightRenderDocument.Pages).
-            SelectMany(Function(p) p.Children.OfType(Of InsightRenderLabel).Where(Function(l) Not String.IsNullOrEmpty(l.Text)).
-                GroupBy(Function(l) l.Top).OrderBy(Function(g) g.Key).
-                Select(Function(g) String.Join(" | ", g.OrderBy(Function(l) l.Left).Select(Function(l) l.Text)))).ToList()
     End Function
 
     Private Shared Async Function StoreContactAsync(Contact As ContactModel) As Task(Of Guid)
@@ -300,29 +189,16 @@ Public Class SyncCardsReportsTests
         End Using
 
         ' Each line of the invoice paid its share of the 60 paid: 40 of 100 and 20 of 50.
-        Dim Detailed = Await DisplayAsync(New rptDebtorBalancesViewModel With {.DebtorBalances = False, .OutstandingInvoicesDetailed = True, .ToDate = Date.Today})
+        Dim Detailed = Await DisplayAsync(Answers, New rptDebtorBalancesViewModel With {.DebtorBalances = False, .OutstandingInvoicesDetailed = True, .ToDate = Date.Today})
         Assert.Equal({$"1 | {Lessons.TransDate:dd-MMM-yy} | 150.00 | 60.00 | 100.00 | 40.00 | Lessons | Violin | Marsh",
                       $"1 | {Lessons.TransDate:dd-MMM-yy} | 150.00 | 60.00 | 50.00 | 20.00 | Lessons | Theory | Marsh"}, Detailed.Where(Function(l) l.Contains("| Lessons |")))
-        Dim Cards = Await DisplayAsync(New rptListCardTransactionsViewModel With {.FromDate = Date.Today.AddDays(-1), .ToDate = Date.Today, .rdoByDate = True})
+        Dim Cards = Await DisplayAsync(Answers, New rptListCardTransactionsViewModel With {.FromDate = Date.Today.AddDays(-1), .ToDate = Date.Today, .rdoByDate = True})
         Assert.Contains($"{Date.Today:dd-MMM-yy} | Harbour Trust", Cards)
-        Dim Scheduled = Await DisplayAsync(New rptPaymentScheduleDuePaymentsViewModel With {.ScheduledDate = Date.Today})
+        Dim Scheduled = Await DisplayAsync(Answers, New rptPaymentScheduleDuePaymentsViewModel With {.ScheduledDate = Date.Today})
         Assert.Contains("40.00 | SCH-1 | Harbour Trust", Scheduled)
         ' The lesson's day, its start and end as text, then as times, and its length.
-        Dim Schedules = Await DisplayAsync(New rptTeacherScheduleViewModel With {.ToDate = Date.Today})
+        Dim Schedules = Await DisplayAsync(Answers, New rptTeacherScheduleViewModel With {.ToDate = Date.Today})
         Assert.Contains($"{Lesson.DayOfWeek} | 10:30 | 11:15 | 10:30 | 11:15 | 45 | 0", Schedules)
     End Function
-
-    ''' <summary>The platform stand-in that also names the data folder.</summary>
-    Private Class FolderPlatform
-        Inherits TestPlatform
-
-        Public DataFolder As String
-
-        Public Overrides Function Invoke(Message As IMessage) As IMessage
-            Dim Method = CType(Message, IMethodCallMessage)
-            If Method.MethodName = NameOf(IPlatformHelper.ApplicationDataFolder) Then Return New ReturnMessage(DataFolder, Nothing, 0, Method.LogicalCallContext, Method)
-            Return MyBase.Invoke(Message)
-        End Function
-    End Class
 
 End Class
