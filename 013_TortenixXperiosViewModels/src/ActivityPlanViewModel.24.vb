@@ -164,6 +164,10 @@ Partial Public Class ActivityPlanViewModel
 
             ' Only the first failed reply from the two tasks is merged into the lookup reply.
             reply.MergeFromFirstFailedReply(replytm)
+            ' The plan's year of this academic year (the only one ManageLKModelsChangesAsync keeps) becomes
+            ' the current year, which the callers read next.
+            Dim LoadedYear = Me.ActivityPlanYearViewModelCollection.VmList.FirstOrDefault
+            If LoadedYear IsNot Nothing Then Await Me.ActivityPlanYearViewModelCollection.SetCurrentListItemAsync(LoadedYear)
 
 
         End If
@@ -205,7 +209,9 @@ Partial Public Class ActivityPlanViewModel
     ''' <summary>
     ''' Brings the plan's year collection in line with the plan years of LKModelList that belong to
     ''' this plan: those the collection lacks are added, and years the list no longer holds leave
-    ''' the collection. Years already held keep their view models (and any edits).
+    ''' the collection. Years already held keep their view models (and any edits). A year added here
+    ''' reads its diary too (LoadDiaryAsync): LoadDiaryRelationalDetailsWithViewModelAsync, which runs
+    ''' beside this, reads the diary of the years held when it starts only.
     ''' </summary>
     Public Async Function ManageLKModelsChangesAsync(LKModelList As List(Of LKActivityPlanYearModel)) As Task(Of ServerReplyContext)
         Dim PlanYears = LKModelList.Where(Function(x) x.ActivityPlan = Me.ActivityPlan).ToList
@@ -216,7 +222,9 @@ Partial Public Class ActivityPlanViewModel
 
         For Each LKModel In PlanYears
             If Not Me.ActivityPlanYearViewModelCollection.VmList.Any(Function(x) x.ActivityPlanYear = LKModel.ActivityPlanYear) Then
-                Dim Reply As ServerReplyContext = Await New ActivityPlanYearViewModel(Me.ActivityPlanYearViewModelCollection, True, Nothing, New LKActivityPlanYearViewModel With {.LKActivityPlanYearModel = LKModel}, False).InitialiseDataloadAsync
+                Dim NewYear As New ActivityPlanYearViewModel(Me.ActivityPlanYearViewModelCollection, True, Nothing, New LKActivityPlanYearViewModel With {.LKActivityPlanYearModel = LKModel}, False)
+                Dim Reply As ServerReplyContext = Await NewYear.InitialiseDataloadAsync
+                If Reply.Success Then Reply = Await NewYear.LoadDiaryAsync()
                 If Not Reply.Success Then Return Reply
             End If
         Next

@@ -134,6 +134,8 @@ Partial Public Class ActivityPlanViewModelCollection
 
 
     Await LoadListLookupsAsync(VMActivityPlanListLookupEnum.TaskResult)
+    ' The lookups of the diary's rows (their academic year ...), which the calendar's chosen entry reads.
+    Await DiaryViewModelCollection.LoadLookupsAsync()
 
     SetCurrentAcademicYearNo()
 

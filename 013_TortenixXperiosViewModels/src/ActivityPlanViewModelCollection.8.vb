@@ -64,6 +64,18 @@ Partial Public Class ActivityPlanViewModelCollection
 
 #End Region
 
+    ''' <summary>
+    ''' The schedule's calendar hands its events on to this (030 ucDiaryDisplay, through
+    ''' ScheduleCommandConverter), as ScheduleEventArgs.
+    ''' </summary>
+    Public ReadOnly Property ScheduleCommand As Object
+        Get
+            If m_ScheduleCommand Is Nothing Then
+                m_ScheduleCommand = CType(Bootstrapper.Resolve(GetType(ICommandFactory)), ICommandFactory).CreateCommandInstance(AddressOf ScheduleCommandExecuteAsync, Function(Param) True)
+            End If
+            Return m_ScheduleCommand
+        End Get
+    End Property
 
     Private Async Function ScheduleCommandExecuteAsync(ScheduleEventArgs As ScheduleEventArgs) As Task
         ' Null arguments match no case and do nothing.

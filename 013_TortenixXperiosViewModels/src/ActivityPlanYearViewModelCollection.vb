@@ -22,6 +22,8 @@ Partial Public Class ActivityPlanViewModelCollection
             RootViewModel.StartScreenUpdate("Updating", 0)
 
             SelectedActivity = DiaryViewModelCollection.CurrentVenueListViewModel
+            ' A session the list read as a lookup row has no record yet; DiariseEntryChangedAsync reads it.
+            Await SelectedActivity.EnsureItemLoadedAsync()
 
             ' Set before DiariseEntryChangedAsync so that call sees it when it applies the
             ' change.

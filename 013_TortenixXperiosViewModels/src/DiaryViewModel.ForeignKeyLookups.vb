@@ -22,6 +22,9 @@ Partial Public Class DiaryViewModel
 
     Public Property AcademicYear_AcademicYearLK As LKAcademicYearViewModel
         Get
+            If m_AcademicYear_AcademicYearLK Is Nothing OrElse Not Nullable.Equals(CType(m_AcademicYear_AcademicYearLK.ID, Guid?), AcademicYear) Then
+                m_AcademicYear_AcademicYearLK = AcademicYearLK?.FirstOrDefault(Function(x) Nullable.Equals(CType(x.ID, Guid?), AcademicYear))
+            End If
             Return m_AcademicYear_AcademicYearLK
         End Get
         Set(value As LKAcademicYearViewModel)

@@ -1,7 +1,8 @@
 ' Stands in for Microsoft.Xaml.Behaviors.Wpf (namespace Microsoft.Xaml.Behaviors, XAML namespace
 ' http://schemas.microsoft.com/xaml/behaviors): Interaction's attached Behaviors and Triggers collections,
 ' Behavior(Of T), TriggerBase/EventTrigger, TriggerAction(Of T), TargetedTriggerAction(Of T) and
-' InvokeCommandAction. Written from the members the program's parts call; the package isn't served here.
+' InvokeCommandAction (with its EventArgsConverter). Written from the members the program's parts call; the
+' package isn't served here.
 Imports System.Collections.Specialized
 Imports System.Reflection
 Imports System.Windows.Input
@@ -493,7 +494,7 @@ Namespace Microsoft.Xaml.Behaviors
         End Property
     End Class
 
-    ''' <summary>Runs a command (with CommandParameter, or the event args when PassEventArgsToCommand) when triggered.</summary>
+    ''' <summary>Runs a command (with CommandParameter, else the event args as EventArgsConverter turns them, or as they are when PassEventArgsToCommand) when triggered.</summary>
     Public NotInheritable Class InvokeCommandAction
         Inherits TriggerAction(Of DependencyObject)
 
@@ -505,6 +506,12 @@ Namespace Microsoft.Xaml.Behaviors
 
         Public Shared ReadOnly PassEventArgsToCommandProperty As DependencyProperty = DependencyProperty.Register(
             "PassEventArgsToCommand", GetType(Boolean), GetType(InvokeCommandAction), New PropertyMetadata(False))
+
+        Public Shared ReadOnly EventArgsConverterProperty As DependencyProperty = DependencyProperty.Register(
+            "EventArgsConverter", GetType(System.Windows.Data.IValueConverter), GetType(InvokeCommandAction), Nothing)
+
+        Public Shared ReadOnly EventArgsConverterParameterProperty As DependencyProperty = DependencyProperty.Register(
+            "EventArgsConverterParameter", GetType(Object), GetType(InvokeCommandAction), Nothing)
 
         Public Property Command As ICommand
             Get
@@ -533,9 +540,28 @@ Namespace Microsoft.Xaml.Behaviors
             End Set
         End Property
 
+        Public Property EventArgsConverter As System.Windows.Data.IValueConverter
+            Get
+                Return DirectCast(GetValue(EventArgsConverterProperty), System.Windows.Data.IValueConverter)
+            End Get
+            Set(value As System.Windows.Data.IValueConverter)
+                SetValue(EventArgsConverterProperty, value)
+            End Set
+        End Property
+
+        Public Property EventArgsConverterParameter As Object
+            Get
+                Return GetValue(EventArgsConverterParameterProperty)
+            End Get
+            Set(value As Object)
+                SetValue(EventArgsConverterParameterProperty, value)
+            End Set
+        End Property
+
         Protected Overrides Sub Invoke(parameter As Object)
             If AssociatedObject Is Nothing OrElse Command Is Nothing Then Return
-            Dim commandParameter = If(Me.CommandParameter, If(PassEventArgsToCommand, parameter, Nothing))
+            Dim commandParameter = If(Me.CommandParameter, EventArgsConverter?.Convert(parameter, GetType(Object), EventArgsConverterParameter, Globalization.CultureInfo.CurrentCulture))
+            If commandParameter Is Nothing AndAlso PassEventArgsToCommand Then commandParameter = parameter
             If Command.CanExecute(commandParameter) Then Command.Execute(commandParameter)
         End Sub
     End Class

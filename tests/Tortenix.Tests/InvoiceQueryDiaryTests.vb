@@ -158,3 +158,49 @@ Partial Public Class ContactLedgerTests
     End Function
 
 End Class
+
+' Issue 34: Diarise ("Diarise from this Session forward") on a school's schedule opened again after its
+' plan was committed and saved (ActivityPlanAndImportTests' set-up): the calendar's session chosen as the
+' view hands it on (030 ucDiaryDisplay's SelectedActivitiesChanged, through ScheduleCommandConverter, to
+' the schedule's ScheduleCommand).
+Partial Public Class ActivityPlanAndImportTests
+
+    <Fact>
+    Public Async Function DiariseFromASessionChosenOnTheReopenedScheduleRunsOnItsPlanYear() As Task
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
+        Tortenix.Core.ViewModels.Bootstrapper.Bind(Of ICommandFactory, Tortenix.Core.WPF.GenericCommand)()
+        Dim School = Await SeedSchoolAsync()
+        Using Proxy As New AcademicYearTermProxy
+            Assert.True((Await Proxy.UpdateAcademicYearTermModelListAsync({New AcademicYearTermModel With {.AcademicYearTerm = Guid.NewGuid, .AcademicYear = ThisYear.AcademicYear,
+                .AcademicYearTermDsc = "Summer", .TermNo = 3, .FromDate = New Date(ThisYear.AcademicYearNo + 1, 4, 20),
+                .ToDate = New Date(ThisYear.AcademicYearNo + 1, 7, 17), .DefaultFirstSession = New Date(ThisYear.AcademicYearNo + 1, 4, 20)}}.ToList)).Success)
+        End Using
+        Await SyncOnceAsync()
+        CreateLocalTables()
+        Dim Card = Await OpenScheduleAsync(School)
+        Dim Year = Await CommitPlanAsync(Card.ActivityPlanViewModelCollection, "Year 3 cello", DayOfWeek.Monday, 3)
+        Assert.True((Await Within("Save", Card.SaveDataAsync())).Success)
+        Await SyncOnceAsync()
+        ' The card opened again, on its Diary tab: the calendar shows the sessions of its first plan.
+        Card = Await OpenScheduleAsync(School)
+        Dim Schedule = Card.ActivityPlanViewModelCollection
+        Assert.True((Await Within("Diary", Schedule.DiaryPreLoadAsync())).Success)
+        Dim Session = Schedule.DiaryViewModelCollection.VmList.Single(Function(x) x.SessionNo = 1)
+
+        Dim Chosen As New ScheduleEventArgs With {.EventName = "SelectedActivitiesChanged", .ActivityList = New List(Of DiaryViewModel) From {Session}}
+        CType(Schedule.ScheduleCommand, System.Windows.Input.ICommand).Execute(Chosen)
+        Dim Deadline = Date.Now.AddSeconds(30)
+        Do Until Session.OrgStartDateTime IsNot Nothing
+            Assert.True(Date.Now < Deadline, "The session was not chosen")
+            Await Task.Delay(50)
+        Loop
+        Dim Diarised = Await Within("Diarise", Schedule.ProcessCommandAsync("Diarise"))
+
+        Assert.True(Diarised.CommandProcessed)
+        Assert.Equal("", String.Join(" | ", Platform.Errors))
+        Assert.Equal(Year.ActivityPlanYear, Schedule.CurrentListViewModel.CurrentActivityPlanYearViewModel.ActivityPlanYear)
+        Assert.Same(Session, Schedule.SelectedActivity)
+        Assert.True(Card.Modified)
+    End Function
+
+End Class
