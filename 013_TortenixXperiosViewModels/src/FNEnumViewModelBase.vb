@@ -102,7 +102,7 @@ Public Class LKLearningMethodViewModelCollection
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Threading.Tasks.Task
         If Index = -1 Then
             ' When the current ID is not in the filtered list, Nothing is passed on.
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault)
         Else
             ' The index counts within the filtered and capped list, not within VMLK.
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

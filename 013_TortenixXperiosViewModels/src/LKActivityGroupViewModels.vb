@@ -49,7 +49,7 @@ Public Class LKActivityGroupViewModelCollection
         If Index = -1 Then
             ' An index of -1 means reselect by SelectedID, not by position. If that ID is
             ' absent from the filtered list, Nothing is passed on.
-            Await SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault)
         Else
             ' An index outside the filtered list gives Nothing through ElementAtOrDefault, not
             ' an exception.

@@ -86,7 +86,7 @@ Public Class LKActivityViewModelCollection
         If Index = -1 Then
             ' -1 means "the item with CurrentID", looked up only in the filtered, capped view, so
             ' a hidden item selects Nothing.
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.LKActivityModel.ID = CurrentLKModel?.ID).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) If(x.LKActivityModel.ID = CurrentLKModel?.ID, False)).FirstOrDefault)
         Else
             ' Out-of-range Index selects Nothing instead of throwing.
             Await SetCurrentLKViewModelAsync(VMFilteredLK.ElementAtOrDefault(Index))

@@ -101,7 +101,7 @@ Public Class LKAdvertViewModelCollection
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
         If (Index = -1) Then
             ' Passes Nothing when SelectedID is archived-hidden, beyond the cap or absent.
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault)
         Else
             ' Index counts within the filtered, capped list, not VMLK.
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

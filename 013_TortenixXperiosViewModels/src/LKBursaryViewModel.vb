@@ -108,7 +108,7 @@ Public Class LKBursaryViewModelCollection
         If Index = -1 Then
             ' An index of -1 selects by CurrentLKID within the filtered list. If that entry is
             ' filtered out or archived, Nothing is selected.
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault)
         Else
             ' The index counts positions in the filtered, capped list, not in VMLK.
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

@@ -115,7 +115,7 @@ Public Class LKCampaignStageViewModelCollection
         If Index = -1 Then
             ' Index -1 selects by SelectID within the filtered list. An item that is archived or
             ' beyond the cap is not found, and Nothing is passed as the current item.
-            Await Me.SetCurrentLKViewModelAsync((From x In Me.VMFilteredLK Where x.ID = CurrentLKModel?.ID).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync((From x In Me.VMFilteredLK Where If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault)
         Else
             Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))
         End If

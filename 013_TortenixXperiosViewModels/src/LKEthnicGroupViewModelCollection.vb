@@ -113,7 +113,7 @@ Public Class LKEthnicGroupViewModelCollection
 
   Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
     If Index = -1 Then
-      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault)
+      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault)
     Else
       ' Index counts within the filtered, capped list, not within VMLK.
       Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

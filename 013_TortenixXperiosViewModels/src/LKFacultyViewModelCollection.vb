@@ -116,7 +116,7 @@ Public Class LKFacultyViewModelCollection
 
   Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
     If Index = -1 Then
-      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault)
+      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault)
     Else
       ' Index counts positions in the filtered view, not in VMLK. An out-of-range index selects
       ' Nothing.

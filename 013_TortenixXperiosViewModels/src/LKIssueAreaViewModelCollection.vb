@@ -104,7 +104,7 @@ Public Class LKIssueAreaViewModelCollection
         ' -1 means select by SelectedID within the filtered list; if no item matches, Nothing is
         ' passed on.
         If Index = -1 Then
-            Await Me.SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault)
         Else
             ' Index counts positions in the filtered list, not in VMLK.
             Await Me.SetCurrentLKViewModelAsync(VMFilteredLK(Index))

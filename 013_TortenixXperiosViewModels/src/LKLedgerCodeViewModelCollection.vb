@@ -121,7 +121,7 @@ Public Class LKLedgerCodeViewModelCollection
     If Index = -1 Then
       ' When no filtered item has SelectedId, Nothing is passed on. Any other index is a position
       ' in the filtered list, not in VMLK.
-      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault())
+      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault())
     Else
       Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))
     End If

@@ -377,7 +377,7 @@ Public Class LKLibraryItemViewModelCollection
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
 
         If Index = -1 Then
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.LKLibraryItemModel.ID = CurrentLKModel?.ID).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) If(x.LKLibraryItemModel.ID = CurrentLKModel?.ID, False)).FirstOrDefault)
         Else
             ' Index is a position in the filtered, capped list, not in VMLK.
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

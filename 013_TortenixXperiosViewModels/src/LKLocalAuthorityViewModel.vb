@@ -130,7 +130,7 @@ Public Class LKLocalAuthorityViewModelCollection
         ' -1 means select by Currentlkid. Any other value is a position in the filtered list, and
         ' an out-of-range position yields Nothing.
         If Index = -1 Then
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault())
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault())
         Else
             Await SetCurrentLKViewModelAsync(VMFilteredLK.ElementAtOrDefault(Index))
         End If

@@ -126,7 +126,7 @@ Public Class LKPayScaleViewModelCollection
         If Index = -1 Then
             ' Index -1 reselects the current lookup item by its ID, looking only within the
             ' filtered view.
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault)
         Else
             'Set Selected LK Item
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

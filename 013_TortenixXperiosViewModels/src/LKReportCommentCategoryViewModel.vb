@@ -102,7 +102,7 @@ Public Class LKReportCommentCategoryViewModelCollection
 			If Index = -1 Then
 				' The lookup runs on the filtered list only. An archived or capped-out SetToID
 				' yields Nothing as the current item.
-				Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault())
+				Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault())
 			Else
 				Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))
 			End If

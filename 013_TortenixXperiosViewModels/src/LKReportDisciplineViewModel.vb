@@ -117,7 +117,7 @@ Public Class LKReportDisciplineViewModelCollection
         ' -1 means select by SelectedID within the filtered and capped list. If that ID is
         ' filtered out, Nothing is passed on.
         If Index = -1 Then
-            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault())
+            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault())
 
         Else
             ' An out-of-range index gives Nothing through ElementAtOrDefault rather than

@@ -114,7 +114,7 @@ Public Class LKResourceLocationViewModelCollection
 
   Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
     If Index = -1 Then
-      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x As LKResourceLocationViewModel) x.ID = CurrentLKModel?.ID).FirstOrDefault())
+      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x As LKResourceLocationViewModel) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault())
       Return
     End If
 

@@ -104,7 +104,7 @@ Public Class LKSubjectViewModelCollection
         If Index = -1 Then
             ' The current item is looked up within the filtered results. If filtering excludes
             ' it, Nothing is passed on.
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault)
         Else
             ' Index is a position in the filtered sequence, not in VMLK.
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

@@ -108,7 +108,7 @@ Public Class LKTeacherContractViewModelCollection
         ' Index -1 selects the filtered item whose ID equals SelectedID. Otherwise the item is
         ' chosen by position, and an index out of range gives Nothing.
         If Index = -1 Then
-            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault)
         Else
             Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.ElementAtOrDefault(Index))
         End If

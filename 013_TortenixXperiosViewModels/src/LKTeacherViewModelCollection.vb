@@ -133,7 +133,7 @@ Public Class LKTeacherViewModelCollection
         ' -1 reselects SelectedID within the filtered list. If that entry is filtered out, Nothing
         ' is passed on.
         If Index = -1 Then
-            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault)
         Else
             Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))
         End If

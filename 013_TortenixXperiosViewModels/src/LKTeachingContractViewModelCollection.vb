@@ -92,7 +92,7 @@ Public Class LKTeachingContractViewModelCollection
 
     If Index = -1 Then
       ' Index -1 selects the filtered item whose ID equals LKID, or Nothing if none matches.
-      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault())
+      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault())
     Else
       Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))
     End If

@@ -129,7 +129,7 @@ Partial Public Class LKTranslationViewModelCollection
         ' -1 selects LKSelectedId, but only within the filtered view. An archived or capped-out
         ' entry yields Nothing.
         If Index = -1 Then
-            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault)
         Else
             ' The index is into the filtered view, not VMLK; out of range passes Nothing.
             Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.ElementAtOrDefault(Index))

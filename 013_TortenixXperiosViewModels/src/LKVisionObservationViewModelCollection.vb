@@ -98,7 +98,7 @@ Public Class LKVisionObservationViewModelCollection
         If Index = -1 Then
             ' Searches the filtered view, so an entry hidden by the filter, archive rule or cap
             ' gives Nothing.
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) If(x.ID = CurrentLKModel?.ID, False)).FirstOrDefault)
         Else
             ' Index counts positions in the filtered view, not in VMLK.
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

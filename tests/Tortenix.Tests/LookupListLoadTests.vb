@@ -1,0 +1,49 @@
+Imports System.ComponentModel
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.ViewModels
+Imports Xunit
+
+''' <summary>
+''' Issue 43: a lookup list whose table holds a row, opened from the menu of the console started
+''' against the data server's stand-in (stubs/DataServer), loads with nothing current.
+''' </summary>
+<Collection("LocalDatabase")>
+Public Class LookupListLoadTests
+    Inherits XperiosConsoleStandInTests
+
+    Public Sub New()
+        MyBase.New("issue43", 890000, "k.moss@alder.example", "Kit", "Moss")
+    End Sub
+
+    ''' <summary>
+    ''' Finance > Ledger Code with one ledger code stored: the list the console loads in the background
+    ''' announces its filtered rows (as its view learns of them) with the stored row, and no error.
+    ''' </summary>
+    <Fact>
+    Public Async Function LedgerCodeListWithOneStoredRowAnnouncesItsFilteredList() As Task
+        Dim Console = Await StartConsoleAsync(New ConfigurationModel With {.BusinessName = "Alder Music Service", .Modules = &HFFFF},
+            Async Function(Key)
+                Using Proxy As New LedgerCodeProxy(Key)
+                    Assert.True((Await Proxy.UpdateLedgerCodeModelAsync(New LedgerCodeModel With {.LedgerCodeDsc = "Tuition income", .LedgerCodeRef = "4000"})).Success)
+                End Using
+            End Function, False, "LedgerCode")
+        Dim Announced As New TaskCompletionSource(Of LKLedgerCodeViewModelCollection)
+        ' The list's view is shown before its load starts; the view then listens to the list.
+        AddHandler Console.PropertyChanged,
+            Sub(Sender, e)
+                If e.PropertyName <> NameOf(Console.LKDisplayView) Then Return
+                Dim List = TryCast(Console.DisplayContainerViewModel.LKViewModelCollection, LKLedgerCodeViewModelCollection)
+                If List IsNot Nothing Then AddHandler List.PropertyChanged, Sub(s, a) If a.PropertyName = "VMFilteredLK" Then Announced.TrySetResult(List)
+            End Sub
+        Dim Press = CType(Console.MenuBarButtonCommand, Action(Of Object))
+        Press("Finance")
+        Await UntilAsync(Function() Console.CurrentSelectedMainMenuItem?.ItemKey = "Finance", "Finance did not open")
+        Press("LedgerCode")
+
+        Assert.Same(Announced.Task, Await Task.WhenAny(Announced.Task, Task.Delay(TimeSpan.FromSeconds(30))))
+        Assert.Equal("Tuition income", Assert.Single(Announced.Task.Result.VMFilteredLK).LKLedgerCodeModel.LedgerCodeDsc)
+        Assert.Empty(Answers.Errors)
+    End Function
+
+End Class
