@@ -14,6 +14,8 @@ Public Class RecordCardBaseModel
             Return _Archive
         End Get
         Set(ByVal Value As Boolean)
+            ' A change is a change of the record, sent with its next save as its other edits are.
+            If Value <> _Archive Then MarkAsModified()
             _Archive = Value
         End Set
     End Property
