@@ -436,9 +436,9 @@ Namespace Infragistics.Win.UltraWinGrid
             m_Layout = layout
         End Sub
         Public Sub Add(band As UltraGridBand)
-            If band.Key <> "" AndAlso m_Layout.Bands.Contains(band.Key) Then Return
+            If band.Key <> "" AndAlso m_Layout.m_Bands.Contains(band.Key) Then Return
             band.Layout = m_Layout
-            m_Layout.Bands.Add(band)
+            m_Layout.m_Bands.Add(band)
         End Sub
     End Class
 
@@ -447,7 +447,14 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Sub New()
             BandsSerializer = New BandsSerializer(Me)
         End Sub
-        Public ReadOnly Property Bands As New BandsCollection()
+        Friend ReadOnly m_Bands As New BandsCollection()
+        ''' <summary>The bands; asked for while the designer initialises the grid, after it was given a source, the grid binds first (a form's own code reads band 0 there).</summary>
+        Public ReadOnly Property Bands As BandsCollection
+            Get
+                If Grid IsNot Nothing Then Grid.BindDeferred()
+                Return m_Bands
+            End Get
+        End Property
         Public ReadOnly Property BandsSerializer As BandsSerializer
         Public ReadOnly Property Override As New UltraGridOverride()
         Public ReadOnly Property GroupByBox As New GroupByBox()
@@ -470,10 +477,10 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property TabNavigation As Integer
         Public Property EmptyRowSettings As New Object()
         Friend Function BandFor(index As Integer) As UltraGridBand
-            While Bands.Count <= index
-                Bands.Add(New UltraGridBand("", -1) With {.Layout = Me})
+            While m_Bands.Count <= index
+                m_Bands.Add(New UltraGridBand("", -1) With {.Layout = Me})
             End While
-            Return Bands(index)
+            Return m_Bands(index)
         End Function
     End Class
 
@@ -913,9 +920,10 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>
         ''' While the designer initialises the grid, it binds once, at EndInit, to the source and
         ''' member it was given; to a source still being initialised (a BindingSource), once that
-        ''' source is.
+        ''' source is; or at once, when its bands are asked for (BindDeferred).
         ''' </summary>
         Private m_Initialising As Boolean
+        Private m_BindDeferred As Boolean
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
             m_Initialising = True
         End Sub
@@ -924,13 +932,19 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim Source = TryCast(m_DataSource, ISupportInitializeNotification)
             If Source IsNot Nothing AndAlso Not Source.IsInitialized Then
                 AddHandler Source.Initialized, AddressOf DataSourceInitialized
-            ElseIf m_DataSource IsNot Nothing Then
-                DataBind()
+            Else
+                BindDeferred()
             End If
+        End Sub
+        ''' <summary>Binds now what waits for EndInit, once it has a source that is initialised.</summary>
+        Friend Sub BindDeferred()
+            Dim Source = TryCast(m_DataSource, ISupportInitializeNotification)
+            If Not m_BindDeferred OrElse m_DataSource Is Nothing OrElse (Source IsNot Nothing AndAlso Not Source.IsInitialized) Then Return
+            DataBind()
         End Sub
         Private Sub DataSourceInitialized(sender As Object, e As EventArgs)
             RemoveHandler CType(sender, ISupportInitializeNotification).Initialized, AddressOf DataSourceInitialized
-            If sender Is m_DataSource Then DataBind()
+            If sender Is m_DataSource Then BindDeferred()
         End Sub
         Private m_DataSource As Object
         Private m_DataMember As String = ""
@@ -976,7 +990,7 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
             Set(value As Object)
                 m_DataSource = value
-                If Not m_Initialising Then DataBind()
+                If m_Initialising Then m_BindDeferred = True Else DataBind()
             End Set
         End Property
 
@@ -986,7 +1000,7 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
             Set(value As String)
                 m_DataMember = If(value, "")
-                If Not m_Initialising Then DataBind()
+                If m_Initialising Then m_BindDeferred = True Else DataBind()
             End Set
         End Property
 
@@ -1015,6 +1029,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         ''' <summary>Reads the rows anew from the data source and lays its properties out as band 0's columns.</summary>
         Public Sub DataBind()
+            m_BindDeferred = False
             If m_BoundList IsNot Nothing Then RemoveHandler m_BoundList.ListChanged, AddressOf BoundListChanged
             m_BoundList = Nothing
             m_Rows.Clear()
