@@ -10,6 +10,9 @@ Imports Tortenix.Xperios.Models
 Public Class ContactLedgerModel
 
     Private ReadOnly Ledger As ContactLedgerViewModelCollection
+    ' The posting the account step (CreditAccount, DebitAccount) was last handed, whose receipt the
+    ' next PostReceiptAddition posts.
+    Private AccountPosting As PostAccountsIntegrationModel
 
     Public Sub New(Ledger As ContactLedgerViewModelCollection)
         Me.Ledger = Ledger
@@ -33,6 +36,7 @@ Public Class ContactLedgerModel
     Public Sub CreditAccount(Posting As PostAccountsIntegrationModel)
         Posting.PostingValue1 = Posting.TransValue
         Posting.PostingValue2 = Posting.TransValue
+        AccountPosting = Posting
     End Sub
 
     ''' <summary>
@@ -42,16 +46,21 @@ Public Class ContactLedgerModel
     Public Sub DebitAccount(Posting As PostAccountsIntegrationModel)
         Posting.PostingValue1 = Posting.TransValue
         Posting.PostingValue2 = 0
+        AccountPosting = Posting
     End Sub
 
     ''' <summary>
     ''' Adds a receipt of PostingValue1 on PostingDate to the ledger's debtor, on account (allocated
-    ''' to no invoice); a card authority receipt is taken by card. The reply carries the receipt's
-    ''' TransID, or the error when the ledger has no debtor or nothing to post.
+    ''' to no invoice), with the receipt type, cheque number and narrative of the posting the account
+    ''' step was last handed (a card authority receipt is taken by card), and marks the schedule's
+    ''' line it pays paid (S, as the schedule's notices read a paid line). The reply carries the
+    ''' receipt's TransID, or the error when the ledger has no debtor or nothing to post.
     ''' </summary>
     Public Function PostReceiptAddition(CurrencyID As Integer, PostingValue1 As Decimal, PostingValue2 As Decimal,
                                         PaymentScheduleID As Guid, PaymentScheduleLineID As Guid, PostingDate As Date,
                                         Optional CreditCardAuthority As Boolean = False) As PostAccountsIntegrationModel
+        Dim Posting = If(AccountPosting, New PostAccountsIntegrationModel)
+        AccountPosting = Nothing
         Dim Result As New PostAccountsIntegrationModel With {.CurrencyID = CurrencyID, .PostingValue1 = PostingValue1, .PostingValue2 = PostingValue2,
             .PostingDate = PostingDate, .TransValue = PostingValue1,
             .TransactionType = If(CreditCardAuthority, XperiosEnums.TransTypeEnum.ttCreditCardAuthority, XperiosEnums.TransTypeEnum.DebtorLedgerReceipt)}
@@ -65,9 +74,12 @@ Public Class ContactLedgerModel
             Return Result
         End If
         Dim Receipt As New DLReceiptModel With {.TransID = Guid.NewGuid, .TransType = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt, .Debtor = Debtor,
-            .TransDate = PostingDate, .TransValue = PostingValue1, .Status = "A", .Narrative = "Receipt on Account",
-            .ReceiptType = If(CreditCardAuthority, DLReceiptModel.ReceiptTypeEnum.Card, DLReceiptModel.ReceiptTypeEnum.Cash)}
+            .TransDate = PostingDate, .TransValue = PostingValue1, .Status = "A", .Narrative = Posting.Narrative, .ChequeNo = Posting.ChequeNo,
+            .ReceiptType = If(CreditCardAuthority, CByte(DLReceiptModel.ReceiptTypeEnum.Card), Posting.ReceiptType)}
         Dim ReceiptViewModel As New DLReceiptViewModel(Ledger, True, Receipt)
+        Dim Line = Ledger.PaymentScheduleViewModelCollection?.VmList.FirstOrDefault(Function(x) x.PaymentScheduleID = PaymentScheduleID)?.
+            PaymentScheduleLineViewModelCollection?.VmList.FirstOrDefault(Function(x) x.PaymentScheduleLineID = PaymentScheduleLineID)
+        If Line IsNot Nothing Then Line.Status = PaymentScheduleLineModel.StatusEnum.Successful
         Result.TransID = Receipt.TransID
         Return Result
     End Function

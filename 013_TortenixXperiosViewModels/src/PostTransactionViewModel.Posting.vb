@@ -37,10 +37,12 @@ Partial Public Class PostTransactionViewModel
     End Property
 
     ''' <summary>
-    ''' The dialog's posting: its value, date and type.
+    ''' The dialog's posting: its value, date and type, and the receipt type, cheque number and
+    ''' narrative entered in it.
     ''' </summary>
     Public Function ToPostAccountsIntegrationModel() As PostAccountsIntegrationModel
-        Return New PostAccountsIntegrationModel With {.TransValue = TransValue, .PostingDate = TransDate, .TransactionType = PostTransactionType}
+        Return New PostAccountsIntegrationModel With {.TransValue = TransValue, .PostingDate = TransDate, .TransactionType = PostTransactionType,
+            .ReceiptType = CByte(ReceiptType), .ChequeNo = If(ChequeNo, ""), .Narrative = If(Narrative, "")}
     End Function
 
 End Class

@@ -17,6 +17,14 @@ Public Class PostAccountsIntegrationModel
     Public Property TransactionType As XperiosEnums.TransTypeEnum = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt
 
     ''' <summary>
+    ''' The receipt a payment posts: how it was paid, its cheque number and its narrative (a
+    ''' receipt on account, in cash, unless the posting's dialog says otherwise).
+    ''' </summary>
+    Public Property ReceiptType As Byte = DLReceiptModel.ReceiptTypeEnum.Cash
+    Public Property ChequeNo As String = ""
+    Public Property Narrative As String = "Receipt on Account"
+
+    ''' <summary>
     ''' The ledger entry the posting made, once it is posted.
     ''' </summary>
     Public Property TransID As Guid?

@@ -428,11 +428,14 @@ Partial Public Class DataServer
                         End Select
                         Cmd.Parameters.AddWithValue("@" & Column, ToDb(Value))
                     Next
+                    ' The program posts a ledger entry with TransNo 0 and leaves its number to the server: a
+                    ' new one takes the next number of its table, a stored one keeps its own.
+                    Dim ValueOf = Function(c As String, Numbered As String) If(c.Equals("TransNo", StringComparison.OrdinalIgnoreCase), $"case when @{c} = 0 then {Numbered} else @{c} end", "@" & c)
                     Select Case State
                         Case DataEnums.ObjectStateEnum.Added
-                            Cmd.CommandText = $"Insert into [{Table.TableName}] ({String.Join(",", Table.Columns.Values.Select(Function(c) $"[{c}]"))}) values ({String.Join(",", Table.Columns.Values.Select(Function(c) "@" & c))})"
+                            Cmd.CommandText = $"Insert into [{Table.TableName}] ({String.Join(",", Table.Columns.Values.Select(Function(c) $"[{c}]"))}) values ({String.Join(",", Table.Columns.Values.Select(Function(c) ValueOf(c, $"(select ifnull(max([{c}]), 0) + 1 from [{Table.TableName}])")))})"
                         Case DataEnums.ObjectStateEnum.Modified
-                            Cmd.CommandText = $"Update [{Table.TableName}] set {String.Join(",", Table.Columns.Values.Where(Function(c) Not Table.Keys.Contains(c)).Select(Function(c) $"[{c}] = @{c}"))} where {KeyWhere}"
+                            Cmd.CommandText = $"Update [{Table.TableName}] set {String.Join(",", Table.Columns.Values.Where(Function(c) Not Table.Keys.Contains(c)).Select(Function(c) $"[{c}] = {ValueOf(c, $"[{c}]")}"))} where {KeyWhere}"
                         Case DataEnums.ObjectStateEnum.Deleted
                             Cmd.CommandText = $"Delete from [{Table.TableName}] where {KeyWhere}"
                     End Select

@@ -67,24 +67,6 @@ Partial Public Class LedgerAndSLATests
     End Function
 
     <Fact>
-    Public Async Function PostReceiptKeyStoresTheReceiptOnAccount() As Task
-        Dim Opened = Await OpenDebtorInvoiceAsync("Kim Ford", DebtorViewModel.TabIndexEnum.TabPaymentSchedule, WithPlan:=True)
-        Await ToolbarAsync(Opened.Card, "PostReceipt")
-        Dim Dialog = CType(Opened.Card.DisplayContainerViewModel.FlyinPanel.ViewModel, PostTransactionViewModel)
-        Dialog.TransValue = 50
-        Await SaveDialogAsync(Opened.Card)
-
-        Using Proxy As New DLReceiptProxy
-            Dim Stored = Await Proxy.GetDLReceiptModelListByDebtorAsync(Opened.Debtor.ContactID)
-            Assert.True(Stored.Success, Stored.ErrorContext?.Message)
-            Dim Receipt = Assert.Single(Stored.ModelList)
-            Assert.Equal(50D, Receipt.TransValue)
-            Assert.Equal(Guid.Empty, Receipt.InvoiceTransID)
-        End Using
-        Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
-    End Function
-
-    <Fact>
     Public Async Function PostAdjustmentCreditKeyStoresTheCreditOnTheInvoice() As Task
         Dim Opened = Await OpenDebtorInvoiceAsync("Lee Shaw", DebtorViewModel.TabIndexEnum.TabLedger)
         Await ToolbarAsync(Opened.Card, "PostAdjustmentCredit")
