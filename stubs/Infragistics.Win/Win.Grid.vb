@@ -2,7 +2,8 @@
 ' UltraCombo and their layout, bands, columns, rows and cells), which can't be had. The grid is a
 ' plain Control that reads its rows from its DataSource (any list or DataTable/DataView, through
 ' ListBindingHelper); cells read and write the bound item's properties (a designer-defined unbound
-' column's cells hold their own values). Layout settings are kept as values.
+' column's cells hold their own values; a list of plain values has one column, "Value", whose cell is
+' the item). Layout settings are kept as values.
 
 Imports System.Collections.ObjectModel
 
@@ -669,6 +670,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Friend Function GetCellValue(column As UltraGridColumn) As Object
             Dim pd = FindProperty(column.Key)
+            If pd Is Nothing AndAlso column.Key = "Value" AndAlso column.DataType Is ListObject?.GetType Then Return ListObject
             If pd Is Nothing Then Return If(m_Unbound.ContainsKey(column), m_Unbound(column), Nothing)
             Return pd.GetValue(ListObject)
         End Function
@@ -1040,8 +1042,11 @@ Namespace Infragistics.Win.UltraWinGrid
             End If
             Dim list = ListBindingHelper.GetList(m_DataSource, m_DataMember)
             Dim band = m_Layout.BandFor(0)
+            Dim ItemType = ListBindingHelper.GetListItemType(list)
+            Dim Plain = ItemType.IsPrimitive OrElse {GetType(String), GetType(Date), GetType(Decimal)}.Contains(ItemType)
+            If Plain Then band.Columns.Add("Value").DataType = ItemType
             ' The bound list's item properties (Mono lacks the overload with a data member).
-            For Each pd As PropertyDescriptor In ListBindingHelper.GetListItemProperties(list)
+            For Each pd As PropertyDescriptor In If(Plain, New PropertyDescriptorCollection(Nothing), ListBindingHelper.GetListItemProperties(list))
                 If Not GetType(IList).IsAssignableFrom(pd.PropertyType) OrElse pd.PropertyType Is GetType(String) OrElse pd.PropertyType Is GetType(Byte()) Then
                     Dim col = band.Columns.Add(pd.Name)
                     If col.DataType Is Nothing Then col.DataType = pd.PropertyType
