@@ -649,6 +649,35 @@ Partial Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBase
         Return Nothing
     End Function
 
+    ''' <summary>
+    ''' The card's own keys, from its state: Popout always; Add, and Edit of a record, in view mode; View in edit mode
+    ''' with nothing changed; Save and Undo once changed, Save &amp; Close where the card can close; Delete
+    ''' or Restore of a stored record in edit mode, as it is archived or not; the filter, select and mail
+    ''' keys as the card's Show...Tool members say. BackScreen has no handler. Nothing for any other
+    ''' key, which the card's own override decides.
+    ''' </summary>
+    Public Overrides Function ShowToolBarTool(ToolBarItemKey As String) As Boolean?
+        Dim Stored As Boolean = EditModeVisible AndAlso ItemModelBase IsNot Nothing AndAlso Not ItemModelBase.IsAdded
+        Select Case ToolBarItemKey
+            Case "Popout" : Return True
+            Case "BackScreen" : Return False
+            Case "ExitWindow" : Return CloseAction IsNot Nothing
+            Case "AddRecord" : Return ViewModeVisible
+            Case "EditRecord" : Return ViewModeVisible AndAlso ItemModelBase IsNot Nothing
+            Case "ViewRecord" : Return EditModeVisible AndAlso Not Modified
+            Case "SaveRecord", "UndoRecord" : Return Modified
+            Case "SaveAndCloseRecord" : Return Modified AndAlso CloseAction IsNot Nothing
+            Case "DeleteRecord" : Return Stored AndAlso Not Archive
+            Case "RestoreRecord" : Return Stored AndAlso Archive
+            Case "FilterOn" : Return ShowFilterOnTool()
+            Case "FilterOff" : Return ShowFilterOffTool()
+            Case "SelectCheckBox" : Return ShowSelectCheckBoxTool()
+            ' V5's cards answer the mail key through ShowCommunicationTools(), Xperios' through its keyed form.
+            Case "SendMail" : Return ShowCommunicationTools() OrElse ShowCommunicationTools(ToolBarItemKey)
+        End Select
+        Return Nothing
+    End Function
+
     Public Overridable Overloads Function ShowCommunicationTools() As Boolean
         Return False
     End Function

@@ -244,6 +244,24 @@ Partial Public Class ExamSessionViewModel
         Me.ExamSessionApplicantViewModelCollection.ShowSelectCheckBox = Not Me.ExamSessionApplicantViewModelCollection.ShowSelectCheckBox
     End Sub
 
+    ''' <summary>
+    ''' SendMail mails the selected applicants; a key the base does not process goes on to the
+    ''' applicants' collection (EditPupil, AddPupil ...), as Group's and Event's do.
+    ''' </summary>
+    Public Overrides Async Function ProcessCommandAsync(Param As String) As Task(Of CommandReplyContext)
+        If Param = "SendMail" Then
+            Await SendMail()
+            Return New CommandReplyContext(True)
+        End If
+        Dim Reply = Await MyBase.ProcessCommandAsync(Param)
+        If Reply.CommandProcessed Then Return Reply
+        If Await Me.ExamSessionApplicantViewModelCollection.ProcessActivityCommandAsync(Param, ServiceType_ServiceTypeLK.LKServiceTypeModel, ExamSessionDsc) Then
+            RefreshToolBar()
+            Return New CommandReplyContext(True)
+        End If
+        Return New CommandReplyContext(False)
+    End Function
+
 #Region "Read Text Fields"
     Private Async Sub ReadFullDsc()
         ' The Reading flag is raised before the await and lowered after either outcome.

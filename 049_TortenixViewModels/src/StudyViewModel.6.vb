@@ -211,6 +211,20 @@ Partial Public Class StudyViewModel
 		Dim v As Boolean = Me.StudyMemberViewModelCollection.ShowSelectCheckBox
 		Me.StudyMemberViewModelCollection.ShowSelectCheckBox = Not v
 	End Sub
+
+	''' <summary>
+	''' A key the base does not process goes on to the members' collection (EditPupil, AddPupil,
+	''' TransferStudy ...), as Group's and Event's do.
+	''' </summary>
+	Public Overrides Async Function ProcessCommandAsync(Param As String) As Task(Of CommandReplyContext)
+		Dim Reply = Await MyBase.ProcessCommandAsync(Param)
+		If Reply.CommandProcessed Then Return Reply
+		If Await Me.StudyMemberViewModelCollection.ProcessActivityCommandAsync(Param, ServiceType_ServiceTypeLK.LKServiceTypeModel, StudyDsc) Then
+			RefreshToolBar()
+			Return New CommandReplyContext(True)
+		End If
+		Return New CommandReplyContext(False)
+	End Function
 #End Region
 
 	Private Sub CalculateStatistics()
