@@ -650,8 +650,9 @@ Partial Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBase
     End Function
 
     ''' <summary>
-    ''' The card's own keys, from its state: Popout always; Add, and Edit of a record, in view mode; View in edit mode
-    ''' with nothing changed; Save and Undo once changed, Save &amp; Close where the card can close; Delete
+    ''' The card's own keys, from its state: Popout in a container not popped out yet; Add, and Edit of a
+    ''' record, in view mode; View in edit mode with nothing changed; Save once changed, Undo once a stored
+    ''' record is changed, Save &amp; Close where the card can close; Delete
     ''' or Restore of a stored record in edit mode, as it is archived or not; the filter, select and mail
     ''' keys as the card's Show...Tool members say. BackScreen has no handler. Nothing for any other
     ''' key, which the card's own override decides.
@@ -659,13 +660,17 @@ Partial Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBase
     Public Overrides Function ShowToolBarTool(ToolBarItemKey As String) As Boolean?
         Dim Stored As Boolean = EditModeVisible AndAlso ItemModelBase IsNot Nothing AndAlso Not ItemModelBase.IsAdded
         Select Case ToolBarItemKey
-            Case "Popout" : Return True
+            Case "Popout"
+                Dim Container As IContainerViewModel = If(DisplayContainerViewModel, ParentContainerViewModel)
+                Return Container IsNot Nothing AndAlso Not Container.IsPopout
             Case "BackScreen" : Return False
             Case "ExitWindow" : Return CloseAction IsNot Nothing
             Case "AddRecord" : Return ViewModeVisible
             Case "EditRecord" : Return ViewModeVisible AndAlso ItemModelBase IsNot Nothing
             Case "ViewRecord" : Return EditModeVisible AndAlso Not Modified
-            Case "SaveRecord", "UndoRecord" : Return Modified
+            Case "SaveRecord" : Return Modified
+            ' Undo reads the record again, so a new record, which the server does not hold yet, has none.
+            Case "UndoRecord" : Return Modified AndAlso ItemModelBase IsNot Nothing AndAlso Not ItemModelBase.IsAdded
             Case "SaveAndCloseRecord" : Return Modified AndAlso CloseAction IsNot Nothing
             Case "DeleteRecord" : Return Stored AndAlso Not Archive
             Case "RestoreRecord" : Return Stored AndAlso Archive
@@ -900,9 +905,11 @@ Partial Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBase
         ' The toolbar's record commands reach the card's own save, add and delete, under whichever
         ' of the twin names (Save/SaveDataAsync, Add/AddAsync, Delete/DeleteAsync) the card overrides.
         Select Case Param
-            Case "SaveRecord"
+            Case "SaveRecord", "SaveAndCloseRecord"
                 Dim Reply As ServerReplyContext = Await OKToSaveAsync()
                 If Reply.Success Then Reply = Await SaveDataAsync()
+                ' Save & Close closes the card once its save went through.
+                If Reply.Success AndAlso Param = "SaveAndCloseRecord" Then CloseAction.Invoke()
                 Return Reply.ToCommandReplyContext(True)
             Case "AddRecord"
                 ' A card the console shows before any row of its list is chosen has only its initial menu: it
@@ -918,6 +925,22 @@ Partial Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBase
                 Return New CommandReplyContext("Add New Record", New ErrorContext("The new record was not added") With {.Title = "Add New Record"})
             Case "DeleteRecord"
                 Return (Await Delete(DisplayName)).ToCommandReplyContext(True)
+            Case "UndoRecord"
+                ' Undo drops the changes: the record is read again without asking to save them.
+                Modified = False
+                Return (Await Undo()).ToCommandReplyContext(True)
+            Case "RestoreRecord"
+                Return (Await RestoreAsync()).ToCommandReplyContext(True)
+            Case "Popout"
+                ' Xperios' container sets DisplayContainerViewModel on its card, V5's ParentContainerViewModel.
+                Await If(DisplayContainerViewModel, ParentContainerViewModel).PopoutViewAsync(MenuItem)
+                Return New CommandReplyContext(True)
+            Case "FilterOn", "FilterOff"
+                SetFilter(Param = "FilterOn")
+                Return New CommandReplyContext(True)
+            Case "SelectCheckBox"
+                Await SelectCheckBoxAsync()
+                Return New CommandReplyContext(True)
         End Select
         'Indicate the command has not been processed (i.e. Command not recognised)
         Await Task.FromResult(Of Boolean)(False)

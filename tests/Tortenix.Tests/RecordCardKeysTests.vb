@@ -24,8 +24,9 @@ Public Class RecordCardKeysTests
     End Function
 
     ''' <summary>
-    ''' Setup > Area: a new record shows Add and Edit in view mode, Save and Undo once its name is
-    ''' typed; in edit mode Edit and Add give way; once saved, View and Delete.
+    ''' Setup > Area: a new record shows Add and Edit in view mode, Save once its name is typed; in
+    ''' edit mode Edit and Add give way; once saved, View and Delete; a changed name, Undo, which reads
+    ''' the stored name again.
     ''' </summary>
     <Fact>
     Public Async Function NewAreaShowsItsKeysAsItsStateAsks() As Task
@@ -41,11 +42,17 @@ Public Class RecordCardKeysTests
         Await ToolbarAsync(Card, "AddRecord")
         Assert.Equal({"Popout", "EditRecord", "AddRecord"}, Shown(Card))
         Card.AreaDsc = "North"
-        Assert.Equal({"Popout", "EditRecord", "AddRecord", "SaveRecord", "UndoRecord"}, Shown(Card))
+        Assert.Equal({"Popout", "EditRecord", "AddRecord", "SaveRecord"}, Shown(Card))
         Await ToolbarAsync(Card, "EditRecord")
-        Assert.Equal({"Popout", "SaveRecord", "UndoRecord"}, Shown(Card))
+        Assert.Equal({"Popout", "SaveRecord"}, Shown(Card))
         Await ToolbarAsync(Card, "SaveRecord")
         Assert.Empty(Answers.Errors)
+        Assert.Equal({"Popout", "ViewRecord", "DeleteRecord"}, Shown(Card))
+        Card.AreaDsc = "South"
+        Assert.Equal({"Popout", "SaveRecord", "DeleteRecord", "UndoRecord"}, Shown(Card))
+        Await ToolbarAsync(Card, "UndoRecord")
+        Assert.Empty(Answers.Errors)
+        Assert.Equal("North", Card.AreaDsc)
         Assert.Equal({"Popout", "ViewRecord", "DeleteRecord"}, Shown(Card))
     End Function
 
@@ -83,9 +90,9 @@ Public Class V5RecordCardKeysTests
         Dim Card = Await AddAsync(Of Tortenix.ViewModels.DepartmentViewModel)(Console, "Setup", "Department")
         Assert.Equal({"Popout", "EditRecord", "AddRecord"}, RecordCardKeysTests.Shown(Card))
         Card.DepartmentDsc = "Brass"
-        Assert.Equal({"Popout", "EditRecord", "AddRecord", "SaveRecord", "UndoRecord"}, RecordCardKeysTests.Shown(Card))
+        Assert.Equal({"Popout", "EditRecord", "AddRecord", "SaveRecord"}, RecordCardKeysTests.Shown(Card))
         Await PressAsync(Card, "EditRecord")
-        Assert.Equal({"Popout", "SaveRecord", "UndoRecord"}, RecordCardKeysTests.Shown(Card))
+        Assert.Equal({"Popout", "SaveRecord"}, RecordCardKeysTests.Shown(Card))
         Await PressAsync(Card, "SaveRecord")
         Assert.Equal({"Popout", "ViewRecord", "DeleteRecord"}, RecordCardKeysTests.Shown(Card))
     End Function
