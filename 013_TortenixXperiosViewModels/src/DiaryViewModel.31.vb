@@ -546,7 +546,7 @@ Partial Public Class DiaryViewModel
         ' In PupilEdit mode every modification marks the root as modified. It also recomputes the
         ' task result on the thread pool without awaiting it, so that work may finish after this
         ' method returns. ParentCollection must not be Nothing here.
-        If Me.ParentCollection.DisplayMode = DiaryViewModelCollection.DisplayModeEnum.PupilEdit Then
+        If Me.ParentCollection.DisplayMode = Global.Tortenix.Xperios.ViewModels.DiaryViewModelCollection.DisplayModeEnum.PupilEdit Then
             Task.Run(Function() Me.SetTaskResultAsync())
             Me.RootViewModel.Modified = True
         End If

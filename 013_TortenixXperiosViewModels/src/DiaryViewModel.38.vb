@@ -14,6 +14,22 @@ Partial Public Class DiaryViewModel
         Pupil = 3
     End Enum
 
+    ''' <summary>
+    ''' Clears the errors shown on the entry before it is checked again (Validate), as a hire's
+    ''' withdrawal does for the entries whose hired resource it cleared
+    ''' (PupilActivityViewModelCollection.WithdrawalPupilActivityAsync): this program keeps no errors on
+    ''' a diary entry, so there are none to clear.
+    ''' </summary>
+    Public Sub ClearErrors()
+    End Sub
+
+    ''' <summary>
+    ''' Checks the entry again after a change made outside its card: what shows it reads it again.
+    ''' </summary>
+    Public Sub Validate()
+        RaisePropertyChanged(String.Empty)
+    End Sub
+
 End Class
 
 ''' <summary>

@@ -185,6 +185,12 @@ Public Class DisplayContainerViewModel
         End Get
     End Property
 
+    Public Sub HideFlyInPanel() Implements IContainerViewModel.HideFlyInPanel
+        FlyinPanelShow = False
+    End Sub
+
+    Public Property PopupDisplayViewModel As Object Implements IContainerViewModel.PopupDisplayViewModel
+
     Private m_IsPopout As Boolean
     Public Property IsPopout As Boolean Implements IContainerViewModel.IsPopout
         Set(value As Boolean)

@@ -37,6 +37,45 @@ Partial Public Class PostTransactionViewModel
     End Property
 
     ''' <summary>
+    ''' The date the posting is made on (TransDate).
+    ''' </summary>
+    Public Property TransactionDate As Date
+        Get
+            Return TransDate
+        End Get
+        Set(value As Date)
+            TransDate = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The date the activity change takes effect: a withdrawal's finish date.
+    ''' </summary>
+    Public ReadOnly Property ActivityDate As Date
+        Get
+            Return FinishDate
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The posting as it goes to the server with the activity change (ToPostAccountsIntegrationModel).
+    ''' </summary>
+    Public ReadOnly Property PostTransactionModel As PostAccountsIntegrationModel
+        Get
+            Return ToPostAccountsIntegrationModel()
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Saves the dialog's posting: its adjustment posted to the ledger; a dialog with no adjustment
+    ''' has nothing of its own to save.
+    ''' </summary>
+    Public Async Function SaveItemAsync() As Task(Of ServerReplyContext)
+        If DLAdjustmentViewModel Is Nothing Then Return New ServerReplyContext
+        Return Await DLAdjustmentViewModel.PostDocumentAsync()
+    End Function
+
+    ''' <summary>
     ''' The dialog's posting: its value, date and type.
     ''' </summary>
     Public Function ToPostAccountsIntegrationModel() As PostAccountsIntegrationModel

@@ -23,6 +23,15 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
+    ''' <summary>
+    ''' The activity's service type by name (its description); Nothing with no service type lookup.
+    ''' </summary>
+    Public ReadOnly Property ServiceName As String
+        Get
+            Return LKServiceTypeViewModel?.ServiceTypeDsc
+        End Get
+    End Property
+
     Public Overridable ReadOnly Property DiscountCodeAmt_Label As String
     Public Overridable ReadOnly Property DiscountCodeAmt_ToolTip As String
     Public Overridable ReadOnly Property DiscountCodeAmt_Visible As Boolean

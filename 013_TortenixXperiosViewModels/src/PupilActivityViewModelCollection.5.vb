@@ -34,6 +34,23 @@ Partial Public Class PupilActivityViewModelCollection
                     Return (Await UpdateStartDateAsync()).ToCommandReplyContext(True)
                 Case "RequestAcceptance"
                     Return (Await RequestAcceptanceAsync()).ToCommandReplyContext(True)
+                Case "Withdrawal", "WithdrawalHire"
+                    ' The withdrawal gives no reply of its own.
+                    Await PrepareWithdrawalPupilActivityAsync(CurrentListViewModel)
+                    Return New CommandReplyContext(True)
+                Case "RejectWithdrawal"
+                    Return (Await PrepareWithdrawalRejectPupilActivityAsync(CurrentListViewModel)).ToCommandReplyContext(True)
+                Case "EditDetail"
+                    Return (Await EditDetailAsync()).ToCommandReplyContext(True)
+                Case "CancelApplication"
+                    Return (Await CancelApplicationAsync()).ToCommandReplyContext(True)
+                Case "RevokeItem"
+                    Return (Await RevokeOfferAsync()).ToCommandReplyContext(True)
+                Case "ApproveRemissionSubsidy"
+                    Return (Await ApproveRemissionSubsidyAsync()).ToCommandReplyContext(True)
+                Case "RejectRemission", "RejectSubsidy"
+                    Await RejectRemissionSubsidyAsync(CStr(Param) = "RejectSubsidy")
+                    Return New CommandReplyContext(True)
                 Case Else
                     Return Await MyBase.ProcessCommandAsync(Param)
             End Select

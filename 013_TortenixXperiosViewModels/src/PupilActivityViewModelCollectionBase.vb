@@ -17,7 +17,7 @@ Partial Public Class PupilActivityViewModelCollection
     ''' go to "E" with no e-mail. Other types revert to "A" with their finish and request fields
     ''' cleared, and are always e-mailed.
     ''' </summary>
-    Private Async Function GetRejectWithdrawalViewModelAsync(pupilActivity As IPupilActivityViewModel, response As RejectWithdrawalViewModel) As Task(Of Boolean)
+    Friend Async Function GetRejectWithdrawalViewModelAsync(pupilActivity As IPupilActivityViewModel, response As RejectWithdrawalViewModel) As Task(Of Boolean)
         If pupilActivity.IsStudyMemberType Then
             If CType(pupilActivity, StudyMemberViewModel).AcceptDate IsNot Nothing Then
                 pupilActivity.Status = "A"

@@ -73,10 +73,12 @@ Public Class RejectWithdrawalViewModel
 #Region "Toolbar"
 
     ''' <summary>
-    ''' No toolbar keys are handled here, so every key goes to the base dialog.
+    ''' Apply Changes shows once the rejection's reason is given; any other key is the base dialog's.
     ''' </summary>
     Public Overrides Function ShowToolBarTool(ToolBarItemKey As String) As Boolean?
         Select Case ToolBarItemKey
+            Case "SaveRecord"
+                Return Not String.IsNullOrEmpty(RejectWithdrawalRequestReason)
             Case Else
                 Return MyBase.ShowToolBarTool(ToolBarItemKey)
         End Select
@@ -85,10 +87,16 @@ Public Class RejectWithdrawalViewModel
 #End Region
 
     ''' <summary>
-    ''' No commands are handled here, so every command is passed to the base dialog.
+    ''' Apply Changes rejects the request: the pupil activity's list sets and saves it as the rejection
+    ''' leaves it (GetRejectWithdrawalViewModelAsync), then the dialog closes (SaveAction). Every other
+    ''' command is passed to the base dialog.
     ''' </summary>
     Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)
         Dim Cmd As String = Param
+        If Cmd = "SaveRecord" AndAlso PupilActivityViewModel IsNot Nothing Then
+            If Await PupilActivityViewModel.ParentCollection.GetRejectWithdrawalViewModelAsync(PupilActivityViewModel, Me) Then SaveAction?.Invoke()
+            Return New CommandReplyContext(True)
+        End If
 
 
         Return Await MyBase.ProcessCommandAsync(Param)

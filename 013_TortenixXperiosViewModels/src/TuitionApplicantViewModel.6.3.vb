@@ -374,6 +374,25 @@ Partial Public Class TuitionApplicantViewModel
 
         End Set
     End Property
+
+    ''' <summary>
+    ''' The prospectus item the application is for (ProspectusItem), as a withdrawal names it.
+    ''' </summary>
+    Public ReadOnly Property ProspectusItemID As Guid?
+        Get
+            Return ProspectusItem
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The application's key (PupilActivityViewModel.ActivityID) read as an optional key, as a
+    ''' withdrawal reads it (WithdrawalPupilActivityAsync); it always holds the key.
+    ''' </summary>
+    Public Shadows ReadOnly Property ActivityID As Guid?
+        Get
+            Return MyBase.ActivityID
+        End Get
+    End Property
     Public ReadOnly Property ProspectusItem_Label As String
         Get
             Dim LabelDsc As String = ""

@@ -154,6 +154,50 @@ Partial Public Class PupilActivityViewModelCollection
     End Function
 
     ''' <summary>
+    ''' The pupil activity keys of DefinePupilActivityMenuToolBar: each shows where its handler
+    ''' (ProcessCommandAsync) can act, in the list's mode on its current row. Any other key is the
+    ''' base's, which hides (Nothing) one it does not know: the keys no handler takes, and
+    ''' CancelProgression and RestoreItem, whose handlers stand out of the build (.12.Other).
+    ''' </summary>
+    Public Overrides Function ShowToolBarTool(ToolBarItemKey As String) As Boolean?
+        Dim Row = CurrentListViewModel
+        Dim Summary = PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.Summary
+        ' A withdrawal is made, or its request rejected, from the list or from the withdrawal task.
+        Dim Withdrawing = Row IsNot Nothing AndAlso (Summary OrElse PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.WithdrawalRequest)
+        Select Case ToolBarItemKey
+            Case "Exit"
+                Return CloseAction IsNot Nothing
+            Case "Withdrawal"
+                Return Withdrawing AndAlso Not Row.IsHireType AndAlso Row.AllowWithdrawal()
+            Case "WithdrawalHire"
+                Return Withdrawing AndAlso Row.IsHireType AndAlso Row.AllowWithdrawal()
+            Case "RejectWithdrawal"
+                ' A row holding a withdrawal request, as the withdrawal task lists them.
+                Return Withdrawing AndAlso Row.Status = "R"
+            Case "EditDetail"
+                Return Summary AndAlso Row IsNot Nothing AndAlso (Row.OnDetailTab OrElse Row.OnDiaryTab)
+            Case "EditStartDate"
+                Return Summary AndAlso Row IsNot Nothing AndAlso (Row.IsTuitionApplicantType OrElse Row.IsHireType OrElse Row.IsGroupMemberType)
+            Case "UpdateStartDate"
+                Return PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.ChangeStartTuition AndAlso SelectedViewModelList.Any AndAlso SelectedViewModelList.All(Function(x) x.IsTuitionApplicantType)
+            Case "CancelApplication", "RevokeItem", "ApproveRemissionSubsidy"
+                Return Summary AndAlso Row IsNot Nothing
+            Case "RejectRemission"
+                Return Summary AndAlso Row?.Remission IsNot Nothing
+            Case "RejectSubsidy"
+                Return Summary AndAlso Row?.Subsidy IsNot Nothing
+            Case "ResourceReturn"
+                Return Summary AndAlso Row IsNot Nothing AndAlso Row.IsHireType
+            Case "ReOffer", "ReInvite"
+                Return Summary AndAlso Row IsNot Nothing AndAlso Row.GetType Is GetType(EventDelegateViewModel)
+            Case "RequestAcceptance"
+                Return Summary AndAlso Row IsNot Nothing AndAlso Row.IsResourceHireServiceType
+            Case Else
+                Return MyBase.ShowToolBarTool(ToolBarItemKey)
+        End Select
+    End Function
+
+    ''' <summary>
     ''' IsDependancyViewModel defaults to True. The root is set before InitialiseViewModel runs,
     ''' so initialisation can rely on it.
     ''' </summary>

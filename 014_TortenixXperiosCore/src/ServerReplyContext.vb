@@ -45,6 +45,20 @@ Public Class ServerReplyContext
     Public Property ReplyEntity As Object
 
     ''' <summary>
+    ''' The record a controller's action sends back (039 WebControllerProxy.PostAsync): the reply's
+    ''' entity.
+    ''' </summary>
+    <IgnoreDataMember, System.Text.Json.Serialization.JsonIgnore>
+    Public Property WebResult As Object
+        Get
+            Return ReplyEntity
+        End Get
+        Set(value As Object)
+            ReplyEntity = value
+        End Set
+    End Property
+
+    ''' <summary>
     ''' A reply that reports the given message's outcome (Class_ActionSuccessful: success).
     ''' </summary>
     Public Sub New(Message As ServerReplyMessage)

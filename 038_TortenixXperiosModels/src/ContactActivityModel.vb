@@ -111,6 +111,8 @@ Public Class ContactActivityModel
 
         <Description("Letter Sent")> LetterSent = 8
         <Description("Letter Received")> LetterReceived = 9
+        ' A withdrawal from an activity (PupilActivityViewModelCollection.WithdrawalPupilActivityAsync).
+        <Description("Withdraw")> Withdraw = 14
 
         ' The view models' spellings: a sent email, a phone call, and texts (SMS, pages, delivery
         ' and marketing texts) sent from the program.

@@ -55,6 +55,8 @@ Public Class XperiosEnums
 		Invoice = DebtorLedgerInvoice
 		Refund = DebtorLedgerRefund
 		Adjustment = DebtorLedgerJournal
+		' The withdrawal's spelling of a debit adjustment (PupilActivityViewModelCollection.WithdrawalPupilActivityAsync).
+		Debit = DebtorLedgerDebit
 		DirectInvoiceFromActivityCost = 111
 		' The refund approval task's spelling of an invoice.
 		TRANSTYPE_INVOICE = DebtorLedgerInvoice

@@ -117,6 +117,14 @@ Public MustInherit Class BaseProxy
         Return Await HttpClientActionAsync(Of ServerObjectReplyContext(Of GetModelType))(HttpMethod.Post, String.Format("{0}?{1}", Api, Query), Body)
     End Function
 
+    ''' <summary>
+    ''' Submits a body of any shape (a record with the posting that goes with it) and returns the
+    ''' object the server sends back.
+    ''' </summary>
+    Protected Friend Async Function PostObjectAndGetObjectAsync(Of GetObjectType)(Api As String, Query As String, Body As Object) As Task(Of ServerObjectReplyContext(Of GetObjectType))
+        Return Await HttpClientActionAsync(Of ServerObjectReplyContext(Of GetObjectType))(HttpMethod.Post, String.Format("{0}?{1}", Api, Query), Body)
+    End Function
+
     Protected Friend Async Function UpdateModelAsync(Of T As IBaseModel)(ObjectName As String, Model As T) As Task(Of ServerReplyContext)
         ' E.g. "Customer" gives "Customer/UpdateCustomerModel", with no query string.
         Dim _Api As String = String.Format("{0}/Update{0}Model", ObjectName)

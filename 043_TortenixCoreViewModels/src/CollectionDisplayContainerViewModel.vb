@@ -226,6 +226,12 @@ Public Class CollectionDisplayContainerViewModel
         End Set
     End Property
 
+    Public Sub HideFlyInPanel() Implements IContainerViewModel.HideFlyInPanel
+        FlyinPanelShow = False
+    End Sub
+
+    Public Property PopupDisplayViewModel As Object Implements IContainerViewModel.PopupDisplayViewModel
+
     Private m_IsPopout As Boolean
     Public Property IsPopout As Boolean Implements IContainerViewModel.IsPopout
         Get

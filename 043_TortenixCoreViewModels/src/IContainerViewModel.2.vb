@@ -15,5 +15,12 @@ Partial Public Interface IContainerViewModel
     Sub Clear()
 
     Property FlyinPanelShow As Boolean
+    ''' <summary>Hides the fly-in panel (FlyinPanelShow off); its panel stays set.</summary>
+    Sub HideFlyInPanel()
+    ''' <summary>
+    ''' A view model shown in a popup over the container, hidden through its Hide; Nothing while none
+    ''' shows (the containers show their dialogs in the fly-in panel).
+    ''' </summary>
+    Property PopupDisplayViewModel As Object
 
 End Interface

@@ -162,6 +162,7 @@ Partial Public Class DataServer
                         Return ServeDirectory(Db, Action, Query, Body)
                     Case "service/savetuitionapplicantservice" : Return SaveTuitionApplicantService(Db, Body)
                     Case "contact/mergematchingcontacts" : Return MergeMatchingContacts(Db, Guid.Parse(Query("PrimaryContactID")))
+                    Case "contact/withdrawcontactfromactivity" : Return WithdrawContactFromActivity(Db, Query, Body)
                     Case "sqlmanager/executeselectquery" : Return ExecuteSelectQuery(Db, Body)
                     Case "sqlmanager/executeselectschemainfo" : Return ExecuteSelectSchemaInfo(Db, Body)
                     Case "sqlmanager/executeselectasjson" : Return ExecuteSelectAsJson(Db, Body)

@@ -330,7 +330,7 @@ Public Class ContactLedgerTests
     ''' The views (030's ViewLoader in the program): each is a stand-in that takes its data context
     ''' (a view got by name is given its data context at once).
     ''' </summary>
-    Private Class TestViews
+    Friend Class TestViews
         Inherits RealProxy
 
         Public Sub New()

@@ -214,7 +214,7 @@ Namespace Global.Tortenix.Xperios.ViewModels
             ' Every tab change puts the diary back into View mode, before the base class handles
             ' the change.
             If ParentCollection.DiaryViewModelCollection IsNot Nothing Then
-                ParentCollection.DiaryViewModelCollection.DisplayMode = DiaryViewModelCollection.DisplayModeEnum.View
+                ParentCollection.DiaryViewModelCollection.DisplayMode = Global.Tortenix.Xperios.ViewModels.DiaryViewModelCollection.DisplayModeEnum.View
             End If
             MyBase.TabIndexChanged(NewTabIndex)
         End Sub
