@@ -314,6 +314,8 @@ Public Class ContactLedgerTests
         Await DecideRefundAsync(Accepted, "Accept")
         Dim Rejected = Await OpenRefundTaskAsync(Tasks, Refunds(1))
         Await DecideRefundAsync(Rejected, "Reject")
+        ' The list stops fetching its tasks, as leaving the task type stops it.
+        Tasks.StopTaskGetList()
 
         Using Proxy As New DLRefundProxy
             Dim Read = Await Proxy.GetDLRefundModelAsync(Refunds(0).TransID, DLRefundDependantEnum.DLRefundLineModel)
