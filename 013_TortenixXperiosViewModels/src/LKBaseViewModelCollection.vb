@@ -593,6 +593,23 @@ Public MustInherit Class LKBaseViewModelCollection
         Await Me.ProcessCurrentLKModelAsync(SelectedLKViewModel)
     End Function
 
+    ''' <summary>
+    ''' Each list's VMLK hands itself to a row added without its ParentCollection (a card's save
+    ''' adds its new row so), as the loaders set it, since the row's IsCurrent reads it.
+    ''' </summary>
+    Private Sub VMLKChanged(sender As Object, e As ComponentModel.PropertyChangedEventArgs) Handles MyBase.PropertyChanged
+        Dim List = If(e.PropertyName = "VMLK", TryCast(CObj(Me).VMLK, Specialized.INotifyCollectionChanged), Nothing)
+        If List Is Nothing Then Exit Sub
+        RemoveHandler List.CollectionChanged, AddressOf VMLKRowsAdded
+        AddHandler List.CollectionChanged, AddressOf VMLKRowsAdded
+    End Sub
+
+    Private Sub VMLKRowsAdded(sender As Object, e As Specialized.NotifyCollectionChangedEventArgs)
+        For Each Row In If(e.NewItems, New ArrayList).OfType(Of LKBaseViewModel).Where(Function(r) r.ParentCollection Is Nothing)
+            Row.ParentCollection = Me
+        Next
+    End Sub
+
 #End Region
 
     Public MustOverride Function SetSelectedAsync(ByVal Index As Integer) As Task Implements ILKBaseViewModelCollection.SetSelectedAsync

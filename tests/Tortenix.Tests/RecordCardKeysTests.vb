@@ -26,7 +26,7 @@ Public Class RecordCardKeysTests
     ''' <summary>
     ''' Setup > Area: a new record shows Add and Edit in view mode, Save once its name is typed; in
     ''' edit mode Edit and Add give way; once saved, View and Delete; a changed name, Undo, which reads
-    ''' the stored name again.
+    ''' the stored name again; Popout then pops the card out, the saved row in the list.
     ''' </summary>
     <Fact>
     Public Async Function NewAreaShowsItsKeysAsItsStateAsks() As Task
@@ -54,6 +54,8 @@ Public Class RecordCardKeysTests
         Assert.Empty(Answers.Errors)
         Assert.Equal("North", Card.AreaDsc)
         Assert.Equal({"Popout", "ViewRecord", "DeleteRecord"}, Shown(Card))
+        Await ToolbarAsync(Card, "Popout")
+        Assert.Empty(Answers.Errors)
     End Function
 
 End Class
