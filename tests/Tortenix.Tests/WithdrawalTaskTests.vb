@@ -75,12 +75,6 @@ Public Class WithdrawalTaskTests
         Return CType(CType(Desktop.TaskItemView, XperiosConsoleTests.TestView).DataContext, PupilActivityViewModelCollection)
     End Function
 
-    ''' <summary>Presses a key of a view model's toolbar and waits until its command has run.</summary>
-    Private Shared Async Function PressAsync(Command As Object, ViewModel As BaseViewModel, Key As String) As Task
-        CType(Command, Action(Of Object))(Key)
-        Await UntilAsync(Function() Not ViewModel.ExecutingCommand, Key & " did not finish")
-    End Function
-
     <Fact>
     Public Async Function RequestsAcceptedAndRejectedFromTheTaskAreStoredSo() As Task
         Dim Sam As New TuitionApplicantModel, Jo As New TuitionApplicantModel
@@ -101,18 +95,18 @@ Public Class WithdrawalTaskTests
         ' Sam's request accepted: Withdrawal, stored withdrawn (active, finishing on the day asked).
         Dim Request = Await OpenTaskAsync(Tasks, Sam)
         Assert.True(Request.ShowToolBarTool("Withdrawal"))
-        Await PressAsync(Request.MenuBarButtonCommand, Request, "Withdrawal")
+        Await ToolbarAsync(Request.MenuBarButtonCommand, Request, "Withdrawal")
 
         ' Jo's rejected: Reject Withdrawal Request opens its dialog, whose Apply Changes, once a
         ' reason is given, stores the application as active again with no leave asked, and closes
         ' the task.
         Request = Await OpenTaskAsync(Tasks, Jo)
         Assert.True(Request.ShowToolBarTool("RejectWithdrawal"))
-        Await PressAsync(Request.MenuBarButtonCommand, Request, "RejectWithdrawal")
+        Await ToolbarAsync(Request.MenuBarButtonCommand, Request, "RejectWithdrawal")
         Dim Dialog = CType(Request.DisplayContainerViewModel.FlyinPanel.ViewModel, RejectWithdrawalViewModel)
         Dialog.RejectWithdrawalRequestReason = "Lessons are paid to the end of term"
         Assert.True(Dialog.ShowToolBarTool("SaveRecord"))
-        Await PressAsync(Dialog.MenuBarButtonCommand, Dialog, "SaveRecord")
+        Await ToolbarAsync(Dialog.MenuBarButtonCommand, Dialog, "SaveRecord")
         Await UntilAsync(Function() Desktop.TaskItemView Is Nothing, "The rejection did not close the task: " & String.Join("; ", Answers.Errors))
         ' The list stops fetching its tasks, as leaving the task type stops it.
         Tasks.StopTaskGetList()

@@ -294,9 +294,14 @@ Public MustInherit Class XperiosConsoleStandInTests
     End Function
 
     ''' <summary>Presses a toolbar button of the card and waits until its command has run.</summary>
-    Protected Shared Async Function ToolbarAsync(Card As IRecordCardBaseViewModel, Key As String) As Task
-        CType(Card.MenuBarButtonCommand, Action(Of Object))(Key)
-        Await UntilAsync(Function() Not CType(Card, BaseViewModel).ExecutingCommand, Key & " did not finish")
+    Protected Shared Function ToolbarAsync(Card As IRecordCardBaseViewModel, Key As String) As Task
+        Return ToolbarAsync(Card.MenuBarButtonCommand, CType(Card, BaseViewModel), Key)
+    End Function
+
+    ''' <summary>Presses a key of a view model's toolbar (a card, a list, a dialog) and waits until its command has run.</summary>
+    Protected Shared Async Function ToolbarAsync(Command As Object, ViewModel As BaseViewModel, Key As String) As Task
+        CType(Command, Action(Of Object))(Key)
+        Await UntilAsync(Function() Not ViewModel.ExecutingCommand, Key & " did not finish")
     End Function
 
     ''' <summary>The platform stand-in that also names the data folder.</summary>
