@@ -1043,7 +1043,7 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim list = ListBindingHelper.GetList(m_DataSource, m_DataMember)
             Dim band = m_Layout.BandFor(0)
             Dim ItemType = ListBindingHelper.GetListItemType(list)
-            Dim Plain = ItemType.IsPrimitive OrElse {GetType(String), GetType(Date), GetType(Decimal)}.Contains(ItemType)
+            Dim Plain = ItemType IsNot Nothing AndAlso (ItemType.IsPrimitive OrElse {GetType(String), GetType(Date), GetType(Decimal)}.Contains(ItemType))
             If Plain Then band.Columns.Add("Value").DataType = ItemType
             ' The bound list's item properties (Mono lacks the overload with a data member).
             For Each pd As PropertyDescriptor In If(Plain, New PropertyDescriptorCollection(Nothing), ListBindingHelper.GetListItemProperties(list))
