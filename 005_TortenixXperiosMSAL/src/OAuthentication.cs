@@ -151,12 +151,12 @@ namespace Tortenix.Xperios.MSAL
 
                 // Save verifier to secure storage (UUID as state)
                 var state = Guid.NewGuid().ToString();
-                // The verifier is kept under the state value until the callback; note the
-                // authorization URL built below does not carry this state.
+                // The verifier is kept under the state value until the callback; the
+                // authorization URL built below carries this state.
                 verifierStore.Save(state, codeVerifier);
 
                 // Compose authorization URL with PKCE challenge
-                var url = LoginAuthority + GetAuthorizationUrl(codeChallenge);
+                var url = LoginAuthority + GetAuthorizationUrl(codeChallenge) + "&state=" + Uri.EscapeDataString(state);
 
                 // Redirect browser to URL
                 await navigationService.NavigateToAuthUrlAsync(url);
