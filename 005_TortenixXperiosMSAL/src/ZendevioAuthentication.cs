@@ -63,10 +63,9 @@ namespace Tortenix.Xperios.MSAL
                 WithExperimentalFeatures(true).
                 WithAuthority(LoginAuthority, true).
                 WithLogging((level, message, pii) => {
-                    // Log lines print level and message only; the pii flag is ignored here even
-                    // though PII logging is switched on.
+                    // Log lines print level and message only; PII logging is switched off.
                     Console.WriteLine($"{level}: {message}");
-                }, LogLevel.Verbose, true).
+                }, LogLevel.Verbose, false).
                 WithIosKeychainSecurityGroup("com.zendevio.login");
 
             // Redirect scheme is "msal" followed by the client id, which must match the redirect
@@ -174,6 +173,10 @@ namespace Tortenix.Xperios.MSAL
                     // argument; today both are the same array.
                     AcquireTokenInteractiveParameterBuilder builder = PublicClientApplication.AcquireTokenInteractive(appScopes);
                     builder.WithUseEmbeddedWebView(true);
+                    if (Parent != null)
+                    {
+                        builder.WithParentActivityOrWindow(Parent);
+                    }
 
                     AuthResult = await builder.ExecuteAsync();
                 }
