@@ -25,8 +25,8 @@ namespace Infragistics.Controls.Barcodes
 		// Maximum width divided by minimum height.
 		public const double MaxAspectRatio = 1000.0;
 
-		public const int StartChar = 0x1FEE8; // 130728
-		public const int StopChar = 0x3F6B1; // 260649
+		public const int StartChar = 0x1FEA8; // 130728
+		public const int StopChar = 0x3FA29; // 260649
 		public const int StartCodeLength = 17;
 		public const int CharLength = 17;
 		public const int StopCodeLength = 18;
