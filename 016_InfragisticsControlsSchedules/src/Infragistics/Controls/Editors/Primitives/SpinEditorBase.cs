@@ -543,7 +543,7 @@ namespace Infragistics.Controls.Editors.Primitives
             {
                 // A positive Delta, meaning the wheel moved away from the user, spins up. A Delta
                 // of 0 is ignored.
-                this.Spin(e.Delta > 0);
+                this.SpinImpl(e.Delta > 0, true);
                 e.Handled = true;
             }
 
