@@ -365,10 +365,10 @@ namespace Infragistics.Controls.Schedules.Primitives
                 {
                     IProjectTask task = this.Task;
                     Project project = task != null ? task.Project : null;
-                    // Token precedence: an explicit LocalToken first, then the project's resolved
-                    // provider token, then the system local time zone. A task without a project
+                    // Token precedence: the project's resolved provider token first, then an
+                    // explicit LocalToken, then the system local time zone. A task without a project
                     // gives no project token.
-                    TimeZoneToken localToken = this.LocalToken ?? (project != null ? project.TimeZoneInfoProviderResolved.LocalToken : null);
+                    TimeZoneToken localToken = (project != null ? project.TimeZoneInfoProviderResolved.LocalToken : null) ?? this.LocalToken;
                     ProjectDuration? adjustment = this.DateTimeAdjustment;
 
                     System.DateTime utcDate = utcDateTime.Value;
