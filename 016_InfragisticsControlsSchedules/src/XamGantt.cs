@@ -440,6 +440,9 @@ namespace Infragistics.Controls.Schedules
                 return;
             }
 
+            if (displayScrollBar == null)
+                return;
+
             displayScrollBar.SetBinding(System.Windows.Controls.Primitives.ScrollBar.ViewportSizeProperty, new System.Windows.Data.Binding("ViewportSize") { Source = gridScrollBar });
             displayScrollBar.SetBinding(System.Windows.Controls.Primitives.ScrollBar.LargeChangeProperty, new System.Windows.Data.Binding("LargeChange") { Source = gridScrollBar });
             displayScrollBar.SetBinding(System.Windows.Controls.Primitives.ScrollBar.SmallChangeProperty, new System.Windows.Data.Binding("SmallChange") { Source = gridScrollBar });
