@@ -3314,9 +3314,10 @@ namespace Infragistics.Controls.Menus
                             this._expandCollapseAnimator.Start();
                             this._expandCollapseAnimator.Flush();
                         }
-                        else if (this.AreKeyTipsDisplayed)
+                        else
                         {
-                            DisplayKeyTips();
+                            if (this.AreKeyTipsDisplayed)
+                                DisplayKeyTips();
 
                             if (!isOpening)
                                 View.OnAfterClose();
