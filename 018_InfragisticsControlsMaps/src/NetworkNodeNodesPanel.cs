@@ -207,8 +207,8 @@ namespace Infragistics.Controls.Maps
         }
 
         /// <summary>
-        /// Empties all connection geometry. Pooled custom paths get their style cleared before they
-        /// are pushed, so a reused path does not keep an old connection's look.
+        /// Empties all connection geometry. Pooled custom paths get their style and line bindings
+        /// cleared before they are pushed, so a reused path does not keep an old connection's look.
         /// </summary>
         internal void DerenderConnections()
         {
@@ -221,10 +221,11 @@ namespace Infragistics.Controls.Maps
                 this.Children.Remove(customPath.Item1);
                 if (customPath.Item2)
                 {
-                    customPath.Item1.ClearValue(FrameworkElement.StyleProperty);
+                    ClearPathBindings((Path)customPath.Item1);
                     this._connectionsPool.Push((Path)customPath.Item1);
                 }
             }
+            _customPaths.Clear();
         }
 
         /// <summary>
