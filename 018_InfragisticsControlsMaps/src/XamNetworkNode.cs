@@ -2177,10 +2177,11 @@ namespace Infragistics.Controls.Maps {
                     break;
                 case FastItemsSourceEventAction.Reset:
                     // The count is captured before the removal; a reset rearranges if there were
-                    // nodes or new items arrive. A reset only clears nodes here; the new items
-                    // come through later insert events.
+                    // nodes or new items arrive. A reset clears nodes and then creates nodes for
+                    // all current items.
                     shouldRearrange = _nodes.Count > 0 || e.Count > 0;
                     this.RemoveNodes(0, _nodes.Count, true);
+                    this.InsertNodes(fis, 0, fis.Count);
                     break;
             }
 
