@@ -375,14 +375,35 @@ namespace Infragistics.Controls.Maps
 				// Failed requests are dropped silently, and nothing is retried.
 				webResponse = webRequest.EndGetResponse(res);
 			}
+			catch (WebException ex)
+			{
+				// An error status still carries a response that holds the connection.
+				if (ex.Response != null)
+					ex.Response.Close();
+				return;
+			}
 			catch (Exception)
 			{
 				return;
 			}
 
-			Stream stream = webResponse.GetResponseStream();
-			var jsonSerializer = new DataContractJsonSerializer(typeof(T));
-			T responseModel = (T)jsonSerializer.ReadObject(stream);
+			T responseModel;
+			try
+			{
+				using (Stream stream = webResponse.GetResponseStream())
+				{
+					var jsonSerializer = new DataContractJsonSerializer(typeof(T));
+					responseModel = (T)jsonSerializer.ReadObject(stream);
+				}
+			}
+			catch (Exception)
+			{
+				return;
+			}
+			finally
+			{
+				webResponse.Close();
+			}
 			if (responseModel == null)
 				return;
 
