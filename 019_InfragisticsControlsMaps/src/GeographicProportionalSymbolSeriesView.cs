@@ -25,6 +25,7 @@ namespace Infragistics.Controls.Maps
 			// Longitude maps to X and latitude maps to Y, so the scatter axes read the geographic
 			// coordinates.
 			this.ProportionalModel.HostedSeries.SetBinding( ScatterBase.MaximumMarkersProperty, new Binding("MaximumMarkers") { Source = this.ProportionalModel });
+			this.ProportionalModel.HostedSeries.SetBinding( ScatterBase.MarkerCollisionAvoidanceProperty, new Binding("MarkerCollisionAvoidance") { Source = this.ProportionalModel });
 			this.ProportionalModel.HostedSeries.SetBinding( ScatterBase.XMemberPathProperty, new Binding("LongitudeMemberPath") { Source = this.ProportionalModel });
 			this.ProportionalModel.HostedSeries.SetBinding( ScatterBase.YMemberPathProperty, new Binding("LatitudeMemberPath") { Source = this.ProportionalModel });
 			this.ProportionalModel.HostedSeries.SetBinding( MarkerSeries.MarkerTypeProperty, new Binding("MarkerType") { Source = this.ProportionalModel });
