@@ -165,8 +165,8 @@ namespace Infragistics.Controls.Maps
 					}
 					break;
 				case ClippingFillRulePropertyName:
-					// Changes are forwarded only after the hosted series exists, so a
-					// ClippingFillRule set earlier is not copied by OnHostedSeriesUpdated.
+					// Changes are forwarded only after the hosted series exists; a
+					// ClippingFillRule set earlier is copied by OnHostedSeriesUpdated.
 					if (this.HostedSeries != null)
 					{
 						((TileSeries)this.HostedSeries).ClippingFillRule = this.ClippingFillRule;
@@ -186,6 +186,7 @@ namespace Infragistics.Controls.Maps
 			base.OnHostedSeriesUpdated( );
 
 			((TileSeries)this.HostedSeries).TileImagery = this.TileImagery;
+			((TileSeries)this.HostedSeries).ClippingFillRule = this.ClippingFillRule;
 
 			// The handler is detached from the previous hosted series so a replaced series neither
 			// leaks nor raises duplicate events.
