@@ -177,9 +177,9 @@ public class ButtonViewModel : ContentViewModel, IButtonViewModel
     {
         get
         {
-            // This reads ButtonLine1 straight from the resolved style, without the parent fallback
-            // that ResolvedButtonLine1Style uses.
-            switch (ResolvedButtonStyle.ButtonLine1.TextStyle.ForegroundColour)
+            // This reads ButtonLine1 through ResolvedButtonLine1Style, with the same parent fallback
+            // that the font lookups use.
+            switch (ResolvedButtonLine1Style.TextStyle.ForegroundColour)
             {
                 case 1:
                     return ParentImpressionViewModel.PalleteViewModel.Colour1;
@@ -214,7 +214,7 @@ public class ButtonViewModel : ContentViewModel, IButtonViewModel
     {
         get
         {
-            switch (ResolvedButtonStyle.ButtonLine2.TextStyle.ForegroundColour)
+            switch (ResolvedButtonLine2Style.TextStyle.ForegroundColour)
             {
                 case 1:
                     return ParentImpressionViewModel.PalleteViewModel.Colour1;
