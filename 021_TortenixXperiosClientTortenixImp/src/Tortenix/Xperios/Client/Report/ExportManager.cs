@@ -110,6 +110,9 @@ public class ExportManager
                 BandSummaryData[BandNo] = new Dictionary<string, double>();
             }
 
+            // The group is closed, so the child band must also start a new group for this row.
+            PreviousDataRow = null!;
+
             if (band.Header is not null && dataRow != null)
             {
                 if (band.Header.Areas is not null)
