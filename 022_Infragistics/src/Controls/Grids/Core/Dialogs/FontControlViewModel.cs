@@ -624,7 +624,7 @@ namespace Infragistics.Controls.Grids.Core.Dialogs
                         }
 
                         cell.CellFormat.Font.ColorInfo = this.SelectedFontColorInfo;
-                        cell.CellFormat.Font.Strikeout = this.Strikeout == false ? ExcelDefaultableBoolean.False : ExcelDefaultableBoolean.True;
+                        cell.CellFormat.Font.Strikeout = this.Strikeout == true ? ExcelDefaultableBoolean.True : ExcelDefaultableBoolean.False;
 
                         // Subscript is checked first. Because the setters keep the two flags
                         // exclusive, at most one of them is true.
