@@ -306,11 +306,11 @@ namespace Infragistics.Controls.Grids.Core
 				bottom = wholeAddress.LastRowIndex - 1;
 			}
 
-			// skip the first row unless navigating from the header row
-			if (!inHeaderRow)
+			// skip the header row unless navigating from it or it is hidden
+			if (!inHeaderRow && table.IsHeaderRowVisible)
 			{
-				// The header row is the first row of the whole address, so the range starts below
-				// it unless navigation began there.
+				// A visible header row is the first row of the whole address, so the range starts
+				// below it unless navigation began there.
 				top++;
 			}
 			SpreadsheetCellRange range = new SpreadsheetCellRange(top, wholeAddress.FirstColumnIndex, bottom, wholeAddress.LastColumnIndex);
