@@ -112,6 +112,10 @@ namespace Infragistics.Controls.Grids.Core
 				this.ToView().Children.Add(_visualContainer);
 				_visualContainer.Clip = _clipGeometry = new RectangleGeometry();
 			}
+			else if (!this.ToView().Children.Contains(_visualContainer))
+			{
+				this.ToView().Children.Add(_visualContainer);
+			}
 
 			var size = base.MeasureOverride(availableSize);
 
