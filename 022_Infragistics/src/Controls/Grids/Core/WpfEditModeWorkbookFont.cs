@@ -203,10 +203,10 @@ namespace Infragistics.Controls.Grids.Core
             #region FontWeight
 
             var fontWeight = GetPropertyValue<FontWeight?>(range, TextElement.FontWeightProperty, null);
-            // A missing weight at the start position is reported as Default rather than taken from
-            // the editor. Over a full selection, a mixed result falls back to the editor's own
+            // A mixed weight over a full selection is reported as Default. When only the start is
+            // read, a missing value falls back to the editor's own
             // FontWeight.
-            if (!fontWeight.HasValue && useStartOnly)
+            if (!fontWeight.HasValue && !useStartOnly)
             {
                 fontInfo.Bold = ExcelDefaultableBoolean.Default;
             }
@@ -222,9 +222,9 @@ namespace Infragistics.Controls.Grids.Core
             #region FontStyle
 
             var fontStyle = GetPropertyValue<FontStyle?>(range, TextElement.FontStyleProperty, null);
-            // Same rule as the weight: Default when the start position has no value, otherwise the
+            // Same rule as the weight: Default when a full selection has no single value, otherwise the
             // editor's FontStyle fills in a missing value.
-            if (!fontStyle.HasValue && useStartOnly)
+            if (!fontStyle.HasValue && !useStartOnly)
             {
                 fontInfo.Italic = ExcelDefaultableBoolean.Default;
             }
