@@ -76,16 +76,14 @@ namespace Infragistics.Controls.Grids.Primitives
         }
 
         /// <summary>
-        /// The cached text is kept when RenderSize.Width equals _lastWidth. It is also kept when
+        /// The cached text is kept when the requested width equals _lastWidth. It is also kept when
         /// the last width was infinite and the new width is either infinite or no wider than the
         /// cached text.
         /// </summary>
         private IGFormattedText GetFormattedText(double width)
         {
-            Size renderSize = this.RenderSize;
-
             // If the width changed, create a a new formatted text
-            if (_formattedText != null && renderSize.Width != _lastWidth)
+            if (_formattedText != null && width != _lastWidth)
             {
                 if (double.IsInfinity(_lastWidth) == false ||
                     (double.IsInfinity(width) == false && width > _formattedText.WidthIncludingTrailingWhitespace))
