@@ -119,7 +119,7 @@ public sealed class FormulaBarNameBox : FormulaBarEditorControlBase
     {
         // Needs both the formula bar and the template combo; called from Initialize and
         // OnApplyTemplate, so it returns quietly until both are present.
-        if (this.FormulaBarControl == null || _nameBoxCombo == null)
+        if (this.FormulaBarControl == null || _nameBoxCombo == null || SpreadsheetControl == null)
         {
             return;
         }
@@ -141,8 +141,12 @@ public sealed class FormulaBarNameBox : FormulaBarEditorControlBase
     
     private void Disconnect()
     {
-        // Only called when a formula bar was set; assumes the template combo exists.
+        // Only called when a formula bar was set; the template combo may not exist yet.
         System.Windows.Data.BindingOperations.ClearAllBindings(this);
+        if (_nameBoxCombo == null)
+        {
+            return;
+        }
         _nameBoxCombo.ItemsSource = null;
         _nameBoxCombo.KeyDown -= new System.Windows.Input.KeyEventHandler(OnNameBoxComboKeyDown);
         _nameBoxCombo.DropDownClosed -= new System.EventHandler(OnNameBoxComboDropDownClosed);
