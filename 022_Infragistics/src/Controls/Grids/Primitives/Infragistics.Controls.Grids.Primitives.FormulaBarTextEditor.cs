@@ -206,7 +206,10 @@ public sealed class FormulaBarTextEditor : FormulaBarEditorControlBase
     
     private void Disconnect()
     {
-        _formulaTextBox.Spreadsheet = null;
+        if (_formulaTextBox != null)
+        {
+            _formulaTextBox.Spreadsheet = null;
+        }
         System.Windows.Data.BindingOperations.ClearAllBindings(this);
     }
     
@@ -257,7 +260,7 @@ public sealed class FormulaBarTextEditor : FormulaBarEditorControlBase
         System.Windows.Point mousePosition = System.Windows.Input.Mouse.GetPosition(SpreadsheetControl);
         // Distance of the pointer below the text box's bottom edge, which is saved again after
         // every step so each delta is relative.
-        double offset = mousePosition.Y + e.VerticalChange - _formulaTextBoxBottomY;
+        double offset = mousePosition.Y - _formulaTextBoxBottomY;
         bool isShrinking = offset < 0d;
         // Truncating division; for example an offset of 25 with a line height of 16 gives one
         // line, and -10 gives zero, so steps smaller than a line are ignored.
