@@ -392,7 +392,7 @@ namespace Infragistics.Controls.Grids.Primitives
 				{
 
 					((SpreadsheetCellEditorBase)o)._inKeyDownCount++;
-				} ) );
+				} ), true );
 
 			// If the cell editor is not the Spreadsheet in edit mode then process the command directly
 			// now.  Otherwise the Spreadsheet will process the command when it gets routed to it.
