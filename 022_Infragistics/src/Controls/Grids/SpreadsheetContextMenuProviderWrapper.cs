@@ -49,7 +49,7 @@ namespace Infragistics.Controls.Grids
 			object target = null;
 			// Only menu types whose numeric value is also a SpreadsheetContextMenuArea can be
 			// looked up in the inner provider, whose ids are areas.
-			if (Enum.IsDefined(typeof(SpreadsheetContextMenuArea), (int)id))
+			if (this._innerProvider != null && Enum.IsDefined(typeof(SpreadsheetContextMenuArea), (int)id))
 			{
 				target = ((ResourceProvider)this._innerProvider)[id];
 			}
@@ -157,15 +157,15 @@ namespace Infragistics.Controls.Grids
 								// that is passed on unchanged.
 								if (string.IsNullOrEmpty(e.PropertyName))
 								{
-									this.OnPropertyChanged("");
+									w.OnPropertyChanged("");
 									return;
 								}
 
 								switch (e.PropertyName)
 								{
-									case "RsourceVersion":
+									case "ResourceVersion":
 										{
-											this.BumpResourceVersion();
+											w.BumpResourceVersion();
 
 											break;
 										}
