@@ -730,7 +730,7 @@ namespace Infragistics.Controls.Grids {
 			// Re-entrancy guard. When a dependency property callback pushes a value into the
 			// engine, the engine raises PropertyChanged for that same name. Ignoring it here stops
 			// the value from being written back over the property that is being set.
-			if (e.PropertyName == this._innerPropertyBeingSet)
+			if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
 				return;
 
 			this.OnImplementation_PropertyChanged(e.PropertyName);
