@@ -23,6 +23,7 @@ namespace Infragistics.Controls.Grids.AutomationPeers
             : base(cellControl)
         {
             this.CellControl = cellControl;
+            this.lastIsSelected = this.IsSelected;
             // Selection handlers are attached now if the cell is already known, and otherwise when
             // the Cell property changes.
             this.CellControl.PropertyChanged += new System.ComponentModel.PropertyChangedEventHandler(CellControl_PropertyChanged);
@@ -92,7 +93,7 @@ namespace Infragistics.Controls.Grids.AutomationPeers
                 if (this.CellControl.Cell != null && this.CellControl.Cell.Grid != null)
                 {
                     PivotCell cell = this.CellControl.Cell as PivotCell;
-                    if (cell != null)
+                    if (cell != null && cell.DataRow.Control != null)
                     {
                         // The data row's control is used as the selection container. Its existing
                         // peer is reused when there is one.
@@ -194,6 +195,8 @@ namespace Infragistics.Controls.Grids.AutomationPeers
 
         #region help methods
 
+        private bool lastIsSelected;
+
         /// <summary>
         /// Skips the work when no UI Automation client is listening.
         /// </summary>
@@ -207,12 +210,16 @@ namespace Infragistics.Controls.Grids.AutomationPeers
 
         void CellControl_PropertyChanged(object sender, System.ComponentModel.PropertyChangedEventArgs e)
         {
-            // Handlers are added again each time Cell changes. Earlier subscriptions are not
-            // removed here.
+            // Handlers are removed and added again each time Cell changes, so they are not
+            // attached twice to the same collections.
             if (e.PropertyName == "Cell")
             {
                 if (this.CellControl == null || this.CellControl.Cell == null || this.CellControl.Cell.Grid == null || this.CellControl.Cell.Grid.SelectionSettings == null)
                     return;
+                this.lastIsSelected = this.IsSelected;
+                this.CellControl.Cell.Grid.SelectionSettings.SelectedCells.CollectionChanged -= new NotifyCollectionChangedEventHandler(SelectedCells_SelectionChanged);
+                this.CellControl.Cell.Grid.SelectionSettings.SelectedRows.CollectionChanged -= new NotifyCollectionChangedEventHandler(SelectedCells_SelectionChanged);
+                this.CellControl.Cell.Grid.SelectionSettings.SelectedColumns.CollectionChanged -= new NotifyCollectionChangedEventHandler(SelectedCells_SelectionChanged);
                 this.CellControl.Cell.Grid.SelectionSettings.SelectedCells.CollectionChanged += new NotifyCollectionChangedEventHandler(SelectedCells_SelectionChanged);
                 this.CellControl.Cell.Grid.SelectionSettings.SelectedRows.CollectionChanged += new NotifyCollectionChangedEventHandler(SelectedCells_SelectionChanged);
                 this.CellControl.Cell.Grid.SelectionSettings.SelectedColumns.CollectionChanged += new NotifyCollectionChangedEventHandler(SelectedCells_SelectionChanged);
@@ -224,10 +231,13 @@ namespace Infragistics.Controls.Grids.AutomationPeers
             if (this.CellControl == null || this.CellControl.Cell == null || this.CellControl.Cell.Grid == null || this.CellControl.Cell.Grid.SelectionSettings == null)
                 return;
 
-            // This is true when any cell, row or column anywhere in the grid is selected, not only
-            // this cell. The old value is taken as the opposite of the new one.
-            bool isSelected = this.CellControl.Cell.Grid.SelectionSettings.SelectedCells.Count > 0 || this.CellControl.Cell.Grid.SelectionSettings.SelectedRows.Count > 0 || this.CellControl.Cell.Grid.SelectionSettings.SelectedColumns.Count > 0;
-            RaiseSceectionChangedEvent(!isSelected, isSelected);
+            // Only this cell's own state is reported, and only when it has changed.
+            bool isSelected = this.IsSelected;
+            if (isSelected == this.lastIsSelected)
+                return;
+            bool oldValue = this.lastIsSelected;
+            this.lastIsSelected = isSelected;
+            RaiseSceectionChangedEvent(oldValue, isSelected);
         }
         #endregion
     }
