@@ -158,6 +158,11 @@ namespace Infragistics.Controls.Grids.AutomationPeers
             if (this.HorizontallyScrollable)
             {
                 double horizontalValue = horizontalPercent / 100.0;
+                if (horizontalPercent == ScrollPatternIdentifiers.NoScroll)
+                {
+                    horizontalValue = (this.HorizontalScrollBar.Value - this.HorizontalScrollBar.Minimum) / (this.HorizontalScrollBar.Maximum - this.HorizontalScrollBar.Minimum);
+                }
+
                 if (horizontalValue > 1.0)
                 {
                     horizontalValue = 1.0;
@@ -174,6 +179,11 @@ namespace Infragistics.Controls.Grids.AutomationPeers
             if (this.VerticallyScrollable)
             {
                 double verticalValue = verticalPercent / 100.0;
+                if (verticalPercent == ScrollPatternIdentifiers.NoScroll)
+                {
+                    verticalValue = (this.VerticalScrollBar.Value - this.VerticalScrollBar.Minimum) / (this.VerticalScrollBar.Maximum - this.VerticalScrollBar.Minimum);
+                }
+
                 if (verticalValue > 1.0)
                 {
                     verticalValue = 1.0;
@@ -191,7 +201,7 @@ namespace Infragistics.Controls.Grids.AutomationPeers
         {
             get
             {
-                return this.HorizontalScrollBar != null;
+                return this.HorizontalScrollBar != null && this.HorizontalScrollBar.Maximum > this.HorizontalScrollBar.Minimum;
             }
         }
 
@@ -201,8 +211,8 @@ namespace Infragistics.Controls.Grids.AutomationPeers
             {
                 if (this.HorizontallyScrollable)
                 {
-                    // This divides by Maximum minus Minimum, which is zero when the bar has no
-                    // range.
+                    // This divides by Maximum minus Minimum, which is positive here because a bar
+                    // with no range is not scrollable.
                     return (this.HorizontalScrollBar.Value - this.HorizontalScrollBar.Minimum) / (this.HorizontalScrollBar.Maximum - this.HorizontalScrollBar.Minimum) * 100.0;
                 }
 
@@ -226,7 +236,7 @@ namespace Infragistics.Controls.Grids.AutomationPeers
 
         public bool VerticallyScrollable
         {
-            get { return this.VerticalScrollBar != null; }
+            get { return this.VerticalScrollBar != null && this.VerticalScrollBar.Maximum > this.VerticalScrollBar.Minimum; }
         }
 
         public double VerticalScrollPercent
@@ -290,6 +300,10 @@ namespace Infragistics.Controls.Grids.AutomationPeers
                 for (int i = 0; i < this.PivotGrid.SelectionSettings.SelectedRows.Count; i++)
                 {
                     var obj = this.PivotGrid.SelectionSettings.SelectedRows[i].Control;
+                    if (obj == null)
+                    {
+                        continue;
+                    }
                     AutomationPeer automationPeer = UIElementAutomationPeer.FromElement(obj) ?? UIElementAutomationPeer.CreatePeerForElement(obj);
                     controlls.Add(ProviderFromPeer(automationPeer));
                 }
@@ -299,6 +313,10 @@ namespace Infragistics.Controls.Grids.AutomationPeers
                 for (int i = 0; i < this.PivotGrid.SelectionSettings.SelectedCells.Count; i++)
                 {
                     var obj = this.PivotGrid.SelectionSettings.SelectedCells[i].Control;
+                    if (obj == null)
+                    {
+                        continue;
+                    }
                     AutomationPeer automationPeer = UIElementAutomationPeer.FromElement(obj) ?? UIElementAutomationPeer.CreatePeerForElement(obj);
                     controlls.Add(ProviderFromPeer(automationPeer));
                 }
@@ -312,14 +330,15 @@ namespace Infragistics.Controls.Grids.AutomationPeers
         #region General
 
         /// <summary>
-        /// Selection is not listed, so the ISelectionProvider members here are reached only through
-        /// the base lookup.
+        /// Table, grid, scroll and selection patterns are served by this peer; others go to the
+        /// base lookup.
         /// </summary>
         public override object GetPattern(PatternInterface patternInterface)
         {
             if (patternInterface == PatternInterface.Table ||
                 patternInterface == PatternInterface.Grid ||
-                patternInterface == PatternInterface.Scroll)
+                patternInterface == PatternInterface.Scroll ||
+                patternInterface == PatternInterface.Selection)
             {
                 return this;
             }
