@@ -799,6 +799,18 @@ namespace Infragistics.Controls.Grids
             {
                 this.RowsGroup.ItemTemplate = newValue;
             }
+            if (newValue != null && this.ColumnsGroup != null)
+            {
+                this.ColumnsGroup.ItemTemplate = newValue;
+            }
+            if (newValue != null && this.FiltersGroup != null)
+            {
+                this.FiltersGroup.ItemTemplate = newValue;
+            }
+            if (newValue != null && this.MeasuresGroup != null)
+            {
+                this.MeasuresGroup.ItemTemplate = newValue;
+            }
         }
         
         /// <summary>
