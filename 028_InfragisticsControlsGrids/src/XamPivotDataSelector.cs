@@ -386,9 +386,8 @@ namespace Infragistics.Controls.Grids
         protected virtual void CreateBinding()
         {
             // Flat data sources have no database, cube or measure group lists, so the drop-downs
-            // stay unbound. The cast gives null for a source that is not a DataSourceBase, which
-            // makes the IsFlatData read fail.
-            if (DataSource == null || (this.DataSource as DataSourceBase).IsFlatData)
+            // stay unbound. A source that is not a DataSourceBase is treated as not flat.
+            if (DataSource == null || (this.DataSource is DataSourceBase && (this.DataSource as DataSourceBase).IsFlatData))
                 return;
             if (_databasesDropDown != null)
             {
