@@ -1702,7 +1702,6 @@ namespace Infragistics.Controls.Grids
 
 			// The field chooser is moved from the old template's panel into the new one, since a
 			// visual can have only one parent.
-			if (this.FieldChooser != null)
 			{
                 if (_areaItemChooserControlPanel != null)
                 {
@@ -1711,7 +1710,10 @@ namespace Infragistics.Controls.Grids
 				_areaItemChooserControlPanel = this.GetTemplateChild("FieldChooserPanel") as Panel;
                 if (_areaItemChooserControlPanel != null)
                 {
-                    _areaItemChooserControlPanel.Children.Add(this.FieldChooser);
+                    if (this.FieldChooser != null)
+                    {
+                        _areaItemChooserControlPanel.Children.Add(this.FieldChooser);
+                    }
                     this.GridLayout.FieldChooserPanel = _areaItemChooserControlPanel;
                 }
 			}
