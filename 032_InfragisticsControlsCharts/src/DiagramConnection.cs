@@ -1234,8 +1234,9 @@ namespace Infragistics.Controls.Charts
                   tempAwayBeginPoint.Y == this.StartPosition.Y &&
                   k < this._middlePoints.Count)
             {
-                tempAwayBeginPoint = this._middlePoints[k];
                 k++;
+                if (k < this._middlePoints.Count)
+                    tempAwayBeginPoint = this._middlePoints[k];
             }
 
             if (tempAwayBeginPoint.X == this.StartPosition.X &&
@@ -1289,8 +1290,9 @@ namespace Infragistics.Controls.Charts
                   tempAwayBeginPoint.Y == this.EndPosition.Y &&
                   k > -1)
             {
-                tempAwayBeginPoint = this._middlePoints[k];
                 k--;
+                if (k > -1)
+                    tempAwayBeginPoint = this._middlePoints[k];
             }
 
             if (tempAwayBeginPoint.X == this.EndPosition.X &&
