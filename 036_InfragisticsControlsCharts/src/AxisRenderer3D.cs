@@ -339,7 +339,7 @@ namespace Infragistics.Controls.Charts
 				fontFamilyProperty = TextBlock.FontFamilyProperty;
 				fontWeightProperty = TextBlock.FontWeightProperty;
 				foregroundProperty = TextBlock.ForegroundProperty;
-				backgroundProperty = TextBlock.BackgroundProperty;
+				backgroundProperty = Control.BackgroundProperty;
 			}
 
 			// Bindings use Scale as the source so later changes to the axis's label or title
