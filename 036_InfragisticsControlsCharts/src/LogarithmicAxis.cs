@@ -125,8 +125,8 @@ namespace Infragistics.Controls.Charts
 						// always be false since any NaN entries should be culled from
 						// the chart in the upstream logic
 
-						minimum = Math.Min(minimum, values.Minimum);
-						maximum = Math.Max(maximum, values.Maximum);
+						minimum = double.IsNaN(this.MinimumValue) ? Math.Min(minimum, values.Minimum) : minimum;
+						maximum = double.IsNaN(this.MaximumValue) ? Math.Max(maximum, values.Maximum) : maximum;
 					}
 
 				}
