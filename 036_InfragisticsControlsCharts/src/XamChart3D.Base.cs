@@ -515,7 +515,7 @@ namespace Infragistics.Controls.Charts
         {
             // Skips the echo of a value this control is itself pushing into the model; see
             // SetInnerProperty.
-            if (e.PropertyName == this._innerPropertyBeingSet)
+            if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
             {
                 return;
             }
