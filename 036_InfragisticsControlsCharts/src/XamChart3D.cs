@@ -34,7 +34,7 @@ namespace Infragistics.Controls.Charts
         public static readonly DependencyProperty CrosshairAxesProperty = DependencyProperty.Register("CrosshairAxes",
             typeof(AxisFlags3D), 
             typeof(XamChart3D), 
-            new PropertyMetadata(AxisFlags3D.XYZ,  (oo, ee) => ((XamScatterSurface3D)oo).OnPropertyUpdated(new PropertyChangedEventArgs<AxisFlags3D>(CrosshairAxesPropertyName, (AxisFlags3D)ee.OldValue, (AxisFlags3D)ee.NewValue))));
+            new PropertyMetadata(AxisFlags3D.XYZ,  (oo, ee) => ((XamChart3D)oo).OnPropertyUpdated(new PropertyChangedEventArgs<AxisFlags3D>(CrosshairAxesPropertyName, (AxisFlags3D)ee.OldValue, (AxisFlags3D)ee.NewValue))));
 
         public static readonly DependencyProperty ToolTipTemplateProperty = DependencyProperty.Register(
             ToolTipTemplatePropertyName, 
