@@ -41,15 +41,15 @@ public class ProxyBase : IDisposable
     }
 
     /// <summary>
-    /// Clearing the client forces the next constructed proxy to build a new one pointing at the
-    /// chosen server. Instances that already exist still reach the static property, which is now
-    /// null until then.
+    /// Clearing the client and building a new one points every proxy at the chosen server.
+    /// Instances that already exist reach the static property, which then holds the new client.
     /// </summary>
     public static void SetAccess(DataMgrInstanceEnum dataMgrInstance, DatabaseInstanceEnum databaseInstance)
     {
         DataMgrInstance = dataMgrInstance;
         DatabaseInstance = databaseInstance;
         SecureHttpClient = null;
+        new ProxyBase().Dispose();
     }
 
     protected async Task<ApiClientResult<T>> GetObjectAsync<T>(string Api, string query, object Body)
