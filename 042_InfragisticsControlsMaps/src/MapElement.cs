@@ -2537,6 +2537,11 @@ namespace Infragistics.Controls.Maps
 						this.Render();
 						layer.PlaceWindow();
 					}
+					else
+					{
+						this.RefreshCaptionText();
+						layer.PlaceWindow();
+					}
 				}
 				else if (dp == MapElement.ValueProperty || dp == ScaledValueProperty || dp == ToolTipProperty
 					|| (dp == null && this.HasCustomProperty(name)))
