@@ -496,13 +496,16 @@ namespace Infragistics.Controls.Maps
 				{
 					MapPolylineCollection polylines = new MapPolylineCollection();
 					// The trailing "; " written by ToString leaves a final segment after the last
-					// semicolon, which is converted and added as well.
+					// semicolon, which is skipped along with any other blank segment.
 					foreach ( string polylineStr in ( value as string ).Split( ';' ) )
 					{
+						if ( polylineStr.Trim().Length == 0 )
+							continue;
 						// Each segment goes through MapPolyline's type converter; its result is
-						// added to the collection even when it is null.
+						// added to the collection only when it is not null.
 						MapPolyline polyline = ( MapPolyline )TypeUtil.ChangeType( typeof( MapPolyline ), polylineStr );
-						polylines.Add( polyline );
+						if ( null != polyline )
+							polylines.Add( polyline );
 					}
 					return polylines;
 				}
