@@ -1,6 +1,7 @@
 using System;
 using System.Windows;
 using System.Windows.Controls;
+using System.Windows.Input;
 using System.Windows.Media;
 using System.Windows.Shapes;
 using System.Collections.Generic;
@@ -782,6 +783,15 @@ namespace Infragistics.Controls.Maps
 			}
 		}
 
+		private void Viewport_MouseLeftButtonDown(object o, MouseButtonEventArgs e) { Map.StateMachine.Dispatch(MapStateTrigger.MouseLeftButtonDown, Map, e); }
+		private void Viewport_MouseMove(object o, MouseEventArgs e) { Map.StateMachine.Dispatch(MapStateTrigger.MouseMove, Map, e); }
+		private void Viewport_MouseLeftButtonUp(object o, MouseButtonEventArgs e) { Map.StateMachine.Dispatch(MapStateTrigger.MouseLeftButtonUp, Map, e); }
+		private void Viewport_MouseLeave(object o, MouseEventArgs e) { Map.StateMachine.Dispatch(MapStateTrigger.MouseLeave, Map, e); }
+		private void Viewport_MouseEnter(object o, MouseEventArgs e) { Map.StateMachine.Dispatch(MapStateTrigger.MouseEnter, Map, e); }
+		private void Viewport_MouseWheel(object o, MouseWheelEventArgs e) { Map.StateMachine.Dispatch(MapStateTrigger.MouseWheel, Map, e); }
+		private void Viewport_KeyDown(object o, KeyEventArgs e) { Map.StateMachine.Dispatch(MapStateTrigger.KeyDown, Map, e); }
+		private void Viewport_KeyUp(object o, KeyEventArgs e) { Map.StateMachine.Dispatch(MapStateTrigger.KeyUp, Map, e); }
+
 		#endregion //Constructor
 
 		#region Logical Parent Property
@@ -810,14 +820,14 @@ namespace Infragistics.Controls.Maps
 						this.Map.ZoomRectChanged -= Map_ZoomRectChanged;
 						this.Map.DragRectChanged -= Map_DragRectChanged;
 
-						this.MouseLeftButtonDown -= (o, e) => Map.StateMachine.Dispatch(MapStateTrigger.MouseLeftButtonDown, Map, e);
-						this.MouseMove -= (o, e) => Map.StateMachine.Dispatch(MapStateTrigger.MouseMove, Map, e);
-						this.MouseLeftButtonUp -= (o, e) => Map.StateMachine.Dispatch(MapStateTrigger.MouseLeftButtonUp, Map, e);
-						this.MouseLeave -= (o, e) => Map.StateMachine.Dispatch(MapStateTrigger.MouseLeave, Map, e);
-						this.MouseEnter -= (o, e) => Map.StateMachine.Dispatch(MapStateTrigger.MouseEnter, Map, e);
-						this.MouseWheel -= (o, e) => Map.StateMachine.Dispatch(MapStateTrigger.MouseWheel, Map, e);
-						this.KeyDown -= (o, e) => Map.StateMachine.Dispatch(MapStateTrigger.KeyDown, Map, e);
-						this.KeyUp -= (o, e) => Map.StateMachine.Dispatch(MapStateTrigger.KeyUp, Map, e);
+						this.MouseLeftButtonDown -= Viewport_MouseLeftButtonDown;
+						this.MouseMove -= Viewport_MouseMove;
+						this.MouseLeftButtonUp -= Viewport_MouseLeftButtonUp;
+						this.MouseLeave -= Viewport_MouseLeave;
+						this.MouseEnter -= Viewport_MouseEnter;
+						this.MouseWheel -= Viewport_MouseWheel;
+						this.KeyDown -= Viewport_KeyDown;
+						this.KeyUp -= Viewport_KeyUp;
 
 						if (this.RootCanvas != null && this.Map.Layers != null)
 						{
@@ -859,14 +869,14 @@ namespace Infragistics.Controls.Maps
 							}
 						}
 
-						this.MouseLeftButtonDown += (o, e) => Map.StateMachine.Dispatch(MapStateTrigger.MouseLeftButtonDown, Map, e);
-						this.MouseMove += (o, e) => Map.StateMachine.Dispatch(MapStateTrigger.MouseMove, Map, e);
-						this.MouseLeftButtonUp += (o, e) => Map.StateMachine.Dispatch(MapStateTrigger.MouseLeftButtonUp, Map, e);
-						this.MouseLeave += (o, e) => Map.StateMachine.Dispatch(MapStateTrigger.MouseLeave, Map, e);
-						this.MouseEnter += (o, e) => Map.StateMachine.Dispatch(MapStateTrigger.MouseEnter, Map, e);
-						this.MouseWheel += (o, e) => Map.StateMachine.Dispatch(MapStateTrigger.MouseWheel, Map, e);
-						this.KeyDown += (o, e) => Map.StateMachine.Dispatch(MapStateTrigger.KeyDown, Map, e);
-						this.KeyUp += (o, e) => Map.StateMachine.Dispatch(MapStateTrigger.KeyUp, Map, e);
+						this.MouseLeftButtonDown += Viewport_MouseLeftButtonDown;
+						this.MouseMove += Viewport_MouseMove;
+						this.MouseLeftButtonUp += Viewport_MouseLeftButtonUp;
+						this.MouseLeave += Viewport_MouseLeave;
+						this.MouseEnter += Viewport_MouseEnter;
+						this.MouseWheel += Viewport_MouseWheel;
+						this.KeyDown += Viewport_KeyDown;
+						this.KeyUp += Viewport_KeyUp;
 					}
 				}
 			}
