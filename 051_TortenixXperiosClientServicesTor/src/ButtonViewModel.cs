@@ -163,7 +163,7 @@ namespace Tortenix.Xperios.ClientServices.TortenixImpressions
         {
             get
             {
-                switch (ResolvedButtonStyle.ButtonLine1.TextStyle.ForegroundColour)
+                switch (ResolvedTextStyle1.ForegroundColour)
                 {
                     case 1:
                         return ParentImpressionViewModel.PalleteViewModel.Colour1;
@@ -188,7 +188,7 @@ namespace Tortenix.Xperios.ClientServices.TortenixImpressions
         {
             get
             {
-                switch (ResolvedButtonStyle.ButtonLine2.TextStyle.ForegroundColour)
+                switch (ResolvedTextStyle2.ForegroundColour)
                 {
                     case 1:
                         return ParentImpressionViewModel.PalleteViewModel.Colour1;
