@@ -140,7 +140,7 @@ namespace Tortenix.Xperios.ClientServices.TortenixImpressions
                 using WebClient webClient = new WebClient();
                 // Downloads synchronously, so the calling thread blocks until the whole image has
                 // arrived.
-                using var stream = new MemoryStream(webClient.DownloadData(imageViewModel.SourceURL));
+                var stream = new MemoryStream(webClient.DownloadData(imageViewModel.SourceURL));
                 imageViewModel.Image = Image.FromStream(stream);
             }
         }
