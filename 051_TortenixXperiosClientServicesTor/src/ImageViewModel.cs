@@ -41,11 +41,14 @@ namespace Tortenix.Xperios.ClientServices.TortenixImpressions
                 // again does nothing, so it is not resized twice.
                 if (ChangePropertyValue<Image>(ref image, value))
                 {
-                    Width = Image.Width;
-                    Height = Image.Height;
+                    if (image != null)
+                    {
+                        Width = Image.Width;
+                        Height = Image.Height;
 
-                    if (RequiredWidth > ParentColumnViewModel.Width)
-                        Resize();
+                        if (RequiredWidth > ParentColumnViewModel.Width)
+                            Resize();
+                    }
 
                     RaisePropertyChanged("Image");
                 }
