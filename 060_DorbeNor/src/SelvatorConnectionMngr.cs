@@ -710,6 +710,11 @@ namespace DorbeNor
 						}
 					}
 					m_evReadWrite.Reset();
+					// A message queued just before the reset would otherwise wait for an unrelated wake-up.
+					if (Queue.Synchronized(m_SendQueue).Count > 0)
+					{
+						m_evReadWrite.Set();
+					}
 				}//while
 
 				m_bActive = false;
