@@ -66,7 +66,18 @@ namespace DorbeNor
 
 						if (msg == null)
 							break;
-						DispatchMessage(msg);
+						try
+						{
+							DispatchMessage(msg);
+						}
+						catch (ThreadAbortException)
+						{
+							throw;
+						}
+						catch (Exception ex)
+						{
+							Console.WriteLine("SelvatorDispatchMessageThread::Run()  Error '{0}'", ex);
+						}
 						msg.Close();
 						msg = null;
 					}
