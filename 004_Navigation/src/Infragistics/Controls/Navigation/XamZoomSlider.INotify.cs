@@ -43,10 +43,9 @@ namespace Infragistics.Controls.Navigation
         /// </summary>
         private void OnImplementation_PropertyChangedImpl(object sender, System.ComponentModel.PropertyChangedEventArgs e)
         {
-            // A null or empty name equals a null _innerPropertyBeingSet only when both are null;
-            // an empty name while nothing is being set still falls through to the full refresh
+            // A null or empty name while nothing is being set falls through to the full refresh
             // below.
-            if (((string)(e.PropertyName)) == ((string)(this._innerPropertyBeingSet)))
+            if (this._innerPropertyBeingSet != null && ((string)(e.PropertyName)) == ((string)(this._innerPropertyBeingSet)))
             {
                 return;
             }
