@@ -84,7 +84,7 @@ using Infragistics.Documents.Excel;using Infragistics.Controls.Grids.Core;using 
 		private void OnImplementation_PropertyChangedImpl(object sender, System.ComponentModel.PropertyChangedEventArgs e)
 		{
 			// Skips the notification raised by our own write so it is not sent out twice.
-			if (e.PropertyName == _innerPropertyBeingSet)
+			if (_innerPropertyBeingSet != null && e.PropertyName == _innerPropertyBeingSet)
 				return;
 
 			this.OnImplementation_PropertyChanged(e.PropertyName);
