@@ -28,14 +28,15 @@ namespace Infragistics.Controls.Grids.AutomationPeers
             : base(cellControl)
         {
             this.CellControl = cellControl;
+            this.lastIsSelected = this.IsSelected;
             // Selection handlers are wired here only when a cell is already attached. A cell that
             // arrives later is wired in CellControl_PropertyChanged instead.
             this.CellControl.PropertyChanged += CellControl_PropertyChanged;
 
             if (this.CellControl.Cell != null)
             {
-                // All three selection collections share one handler, because a header reports
-                // itself selected if any of them changes.
+                // All three selection collections share one handler, because a change in any of
+                // them can change this header's selection.
                 this.CellControl.Cell.Grid.SelectionSettings.SelectedCells.CollectionChanged += this.SelectedCells_SelectionChanged;
                 this.CellControl.Cell.Grid.SelectionSettings.SelectedRows.CollectionChanged += this.SelectedCells_SelectionChanged;
                 this.CellControl.Cell.Grid.SelectionSettings.SelectedColumns.CollectionChanged += this.SelectedCells_SelectionChanged;
@@ -409,7 +410,7 @@ namespace Infragistics.Controls.Grids.AutomationPeers
 
         /// <summary>
         /// When the cell changes, the peer subscribes to the new cell and its grid's selection
-        /// collections. Previous subscriptions stay in place.
+        /// collections. Handlers are removed first, so they are not attached twice.
         /// </summary>
         void CellControl_PropertyChanged(object sender, PropertyChangedEventArgs e)
         {
@@ -417,6 +418,11 @@ namespace Infragistics.Controls.Grids.AutomationPeers
             {
                 if (this.CellControl.Cell != null)
                 {
+                    this.lastIsSelected = this.IsSelected;
+                    this.CellControl.Cell.PropertyChanged -= this.Cell_PropertyChanged;
+                    this.CellControl.Cell.Grid.SelectionSettings.SelectedCells.CollectionChanged -= this.SelectedCells_SelectionChanged;
+                    this.CellControl.Cell.Grid.SelectionSettings.SelectedRows.CollectionChanged -= this.SelectedCells_SelectionChanged;
+                    this.CellControl.Cell.Grid.SelectionSettings.SelectedColumns.CollectionChanged -= this.SelectedCells_SelectionChanged;
                     this.CellControl.Cell.PropertyChanged += this.Cell_PropertyChanged;
 
                     this.CellControl.Cell.Grid.SelectionSettings.SelectedCells.CollectionChanged += this.SelectedCells_SelectionChanged;
@@ -451,20 +457,23 @@ namespace Infragistics.Controls.Grids.AutomationPeers
         #region SelectedCells_SelectionChanged
 
         /// <summary>
-        /// The selected state reported here reflects whether anything in the grid is selected, not
-        /// whether this header is.
+        /// Only this header's own state is reported, and only when it has changed.
         /// </summary>
         private void SelectedCells_SelectionChanged(object sender, NotifyCollectionChangedEventArgs e)
         {
             if (this.CellControl.Cell != null)
             {
-                bool isSelected = this.CellControl.Cell.Grid.SelectionSettings.SelectedCells.Count > 0 ||
-                    this.CellControl.Cell.Grid.SelectionSettings.SelectedRows.Count > 0 ||
-                    this.CellControl.Cell.Grid.SelectionSettings.SelectedColumns.Count > 0;
+                bool isSelected = this.IsSelected;
+                if (isSelected == this.lastIsSelected)
+                    return;
+                bool oldValue = this.lastIsSelected;
+                this.lastIsSelected = isSelected;
 
-                RaiseSceectionChangedEvent(!isSelected, isSelected);
+                RaiseSceectionChangedEvent(oldValue, isSelected);
             }
         }
+
+        private bool lastIsSelected;
 
         #endregion
 
