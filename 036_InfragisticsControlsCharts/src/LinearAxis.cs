@@ -135,8 +135,8 @@ namespace Infragistics.Controls.Charts
 
 			#region Calculate scaling range by querying tracked values
 
-			// Data is read only when at least one end is automatic. A fixed end is still fed into
-			// Min and Max, so the data can widen it past the fixed setting.
+			// Data is read only when at least one end is automatic, and it widens only an automatic
+			// end; a fixed end keeps its setting.
 			if (double.IsNaN(this.MinimumValue) ||
 				double.IsNaN(this.MaximumValue))
 			{
@@ -157,13 +157,13 @@ namespace Infragistics.Controls.Charts
 							{
 								if (!double.IsInfinity(value) && !double.IsNaN(value))
 								{
-									minimum = Math.Min(value, minimum);
+									minimum = double.IsNaN(this.MinimumValue) ? Math.Min(value, minimum) : minimum;
 								}
 							}
 						}
 						else
 						{
-							minimum = Math.Min(minimum, values.Minimum);
+							minimum = double.IsNaN(this.MinimumValue) ? Math.Min(minimum, values.Minimum) : minimum;
 						}
 
 						if (double.IsInfinity(values.Maximum))
@@ -172,13 +172,13 @@ namespace Infragistics.Controls.Charts
 							{
 								if (!double.IsInfinity(value) && !double.IsNaN(value))
 								{
-									maximum = Math.Max(value, maximum);
+									maximum = double.IsNaN(this.MaximumValue) ? Math.Max(value, maximum) : maximum;
 								}
 							}
 						}
 						else
 						{
-							maximum = Math.Max(maximum, values.Maximum);
+							maximum = double.IsNaN(this.MaximumValue) ? Math.Max(maximum, values.Maximum) : maximum;
 						}
 					}
 				}
