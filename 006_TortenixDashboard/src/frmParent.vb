@@ -92,7 +92,6 @@ Partial Public Class frmParent
     End Sub
 
     ''' <summary>
-    ''' #INH-44
     ''' </summary>
     ''' <remarks></remarks>
     Public Overrides Function Populate(DisplayType As Tortenix.CoreV4.formDisplayType, ID As System.Guid) As System.Guid
@@ -456,9 +455,8 @@ Partial Public Class frmParent
     End Sub
 
     Private Sub dgPupils_DoubleClickRow(sender As Object, e As EventArgs) Handles dgPupils.DoubleClickRow
-        'Removed Try Catch to avoid issue JIRA-176/RA 3809
-        '#INH-19. The ongoing issue resulted from not allowing record cards to open
-        'Fault Ref:  RA-3613
+        'Removed Try Catch
+        'The ongoing issue resulted from not allowing record cards to open
         'Allow Users To Switch Pupils Where Child Is A Parent
 
         If Me.CurDisplayType = formDisplayType.AddNew Then Exit Sub

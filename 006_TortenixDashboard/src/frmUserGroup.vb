@@ -105,7 +105,7 @@ Public Class frmUserGroup
                 _New.ID = tblUserGroup.UserGroup
                 _New.UserGroupDsc = tblUserGroup.UserGroupDsc
 
-                ' #2632: AddNew is left in a state where it is expecting the calling program to change the 
+                ' AddNew is left in a state where it is expecting the calling program to change the 
                 '        properties of the new record, so it will remain in an "Add" state until the next
                 '        change. This means that having made a change to the list of available sites, this
                 '        added site must have a change applied or it will not be saved in the database. 

@@ -64,7 +64,7 @@ Partial Public Class ActivityPlanYearViewModel
         RaisePropertyChanged("VenueRegister")
 
         'recalculate the stats....
-        'if the diary is being viewed it already calcs on load at least once so we dont need to re-run #2620
+        'if the diary is being viewed it already calcs on load at least once so we dont need to re-run
         If CalculationRequired = True AndAlso
             ActivityPlanViewModelCollection.DiaryViewModelCollection.DisplayDiaryView = False Then
             CalculateStats()
@@ -263,7 +263,7 @@ Partial Public Class ActivityPlanYearViewModel
             ResetScheduleCache()
 
 
-            'stops the projected times getting carried over when you create a 2nd diary on creation of a new activity #2745
+            'stops the projected times getting carried over when you create a 2nd diary on creation of a new activity
             SetProjectedDiaryCache(Pupil)
 
             'load the schedule into the cache....
@@ -361,7 +361,7 @@ Partial Public Class ActivityPlanYearViewModel
 
             Next
 
-            'under scope #5902 we need to default the pupil charge rate
+            'we need to default the pupil charge rate
             'we should reset the JIF SLA to 0
             ActivityRateChargeSetModel.PaySLARateCharge = 0
 

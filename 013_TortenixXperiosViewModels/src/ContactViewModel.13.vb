@@ -18,7 +18,7 @@ Partial Public Class ContactViewModel
     ''' </summary>
     Public Overrides Async Function InitialiseDataloadAsync() As Task(Of ServerReplyContext)
 
-        '#10775 Enabled asynchronous loading for complex contact view model
+        'Enabled asynchronous loading for complex contact view model
         If ComplexViewModel Then
             ' ConfigureAwait(False) lets the code after each await resume on a thread-pool thread,
             ' so the toolbar merges below may not run on the caller's context.

@@ -81,7 +81,7 @@ Partial Public Class ContactViewModel
         ' The scope is disposed at End Using, including on the early Exit Function.
         Using Me.ToolbarCoordinator.BeginScope
 
-            'Mod #1589 include the user information
+            'include the user information
             Dim svrReply As ServerReplyContext = Await Me.UserViewModel.GetItemAsync(1)
 
             If svrReply.Success = False Then

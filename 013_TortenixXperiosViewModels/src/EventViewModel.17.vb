@@ -36,7 +36,7 @@ Partial Public Class EventViewModel
         End Get
     End Property
 
-    'Issue #538 Block All Communication
+    'Block All Communication
     <VSEditor(
         "tblContact",
         "BlockAllCommunication"
@@ -655,7 +655,7 @@ Partial Public Class EventViewModel
                 RaisePropertyChanged(NameOf(ActivityLevel_Visible))
 
             Case NameOf(AcademicYear)
-                'Issue #533: Management of start and end date when academic year is changed.
+                'Management of start and end date when academic year is changed.
                 If AcademicYear_AcademicYearLK IsNot Nothing Then
                     ' Changing the academic year replaces both dates with the year's bounds,
                     ' discarding any dates entered earlier. If the year does not resolve to a
@@ -670,7 +670,7 @@ Partial Public Class EventViewModel
                 RaisePropertyChanged(NameOf(StartMaxDate))
                 RaisePropertyChanged(NameOf(FinishMinDate))
             Case NameOf(ServiceType)
-                'Issue #530: When the service type is changed, the ledger code should also be updated.
+                'When the service type is changed, the ledger code should also be updated.
                 LedgerCode = ServiceType_LedgerCode
         End Select
     End Sub
@@ -685,7 +685,6 @@ Partial Public Class EventViewModel
     Public Overrides Function UserCodeCheckVisibility(PropertyName As String) As TortenixCoreEnums.CheckVisibilityEnum
         Select Case PropertyName
 
-            'Issue #467
             Case "ActivityLevel"
                 ' Show, not Notspecified, so the level stays visible when empty in view mode while
                 ' the section box is ticked.

@@ -700,7 +700,7 @@ Partial Public Class IssueViewModelCollection
                 m_SelectedStatusList.Add(New KeyValuePair(Of String, String)("W", XperiosLanguage.GetLanguageString("AwaitingDevelopment_Label", "Awaiting Development")))
                 m_SelectedStatusList.Add(New KeyValuePair(Of String, String)("", XperiosLanguage.GetLanguageString("All", "All")))
 
-                'issue 819 Professional Help show specific status on start 
+                'Professional Help show specific status on start 
                 If OperationMode = 0 Then
                     SelectedStatus = m_SelectedStatusList.Item(0)
                 Else

@@ -88,7 +88,7 @@ Public Class LKDataPointEventViewModelCollection
 	End Sub
 
 	Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of ServerReplyContext)
-		' until story #1169243 is done - return nothing
+		' not done yet - return nothing
 		Return Await Task.FromResult(New ServerReplyContext())
 	End Function
 

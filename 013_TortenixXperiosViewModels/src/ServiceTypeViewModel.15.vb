@@ -313,7 +313,7 @@ Partial Public Class ServiceTypeViewModel
                 Return XperiosLanguage.GetLanguageString("DaysWaitingListInvitesOpen_ToolTip", "Days an Invite Is kept open after Delegate Is invited from the waiting list. Invite Is revoked If Not accepted within this period")
             Case "InviteOpenPeriodText"
                 Return XperiosLanguage.GetLanguageString("InviteOpenPeriodText_ToolTip", "The text displayed On the web portal alongside invitations")
-            Case "RequestAdditionalContactsIfAdult" '01/08/2022 Bug 5275
+            Case "RequestAdditionalContactsIfAdult"
                 Return XperiosLanguage.GetLanguageString("RequestAdditionalContactsIfAdult_ToolTip", "If the applicant Is an adult, Do you want To request an additional contact")
             Case "ProgressActivities"
                 ' VenueSpace and Equipment types progress hires rather than pupils, so they

@@ -82,7 +82,7 @@ Public Class BIQuery_TeacherScheduleModel
     <DataMember>
     Public Property ContactCategory As Integer = 0
 
-    '' As requested in ticket 1817 2/4/2021
+    '' As requested 2/4/2021
     <DataMember>
     Public Property ActivityPlan As Guid = Guid.Empty
 
@@ -149,19 +149,19 @@ Public Class BIQuery_TeacherScheduleModel
     Public Property TaskResult As Guid? = Nothing '' new column for our task
 
     <DataMember>
-    Public Property VenueAddressLine1 As String = Nothing '' ticket 280
+    Public Property VenueAddressLine1 As String = Nothing
 
     <DataMember>
-    Public Property VenueAddressLine2 As String = Nothing '' ticket 280
+    Public Property VenueAddressLine2 As String = Nothing
 
     <DataMember>
-    Public Property VenueTown As String = Nothing '' ticket 280
+    Public Property VenueTown As String = Nothing
 
     <DataMember>
-    Public Property VenueCounty As String = Nothing '' ticket 280
+    Public Property VenueCounty As String = Nothing
 
     <DataMember>
-    Public Property VenuePostCode As String = Nothing '' ticket 280
+    Public Property VenuePostCode As String = Nothing
 
 #End Region
 End Class

@@ -35,7 +35,6 @@ Partial Public Class CustomerProxy
         If UseMasterDatabase Then
             _TableName &= "Master"
         End If
-        'Issue #115
         Using _Connection As New DatabaseConnection
             Using _Transaction As SqliteTransaction = _Connection.Connection.BeginTransaction(True)
                 ' The three commands are built once, bound to the transaction and reused for

@@ -121,7 +121,7 @@ Partial Public Class HireViewModel
     Public Async Function EnsureBooker_BookerLKLoaded() As Task
         'this is called from
         '   booker 
-        '   and imported-by Ids section - Use-Case #1
+        '   and imported-by Ids section
         'in the latter case, we only have an Id; and no model
 
         If (m_Booker_BookerLK Is Nothing) OrElse (m_Booker_BookerLK.ID <> Booker) Then 'we need to load this (again?)
