@@ -1,7 +1,7 @@
 Imports Tortenix.Xperios.Core
 
 ''' <summary>
-''' What the ledger documents' first-commit loaders call on the entry and the ledger: a lookup row
+''' What the ledger documents' loaders call on the entry and the ledger: a lookup row
 ''' read again through a proxy's link (DLInvoiceViewModel.UpdateLKDataAsync), and the ledger's
 ''' work in progress (DLInvoiceViewModel.LoadAssociatedTransactionsAsync).
 ''' </summary>

@@ -5,7 +5,7 @@ Imports Tortenix.Xperios.Models.XperiosEnums
 ''' <summary>
 ''' The ledger toolbar's posting dialogs (Post Invoice, Post Adjustment Debit/Credit, Post Receipt),
 ''' built as PrepareReAllocate and PreparePostDLRefund build theirs, whose saves hand on to the
-''' first commit's posting handlers (.16's PostDLInvoiceAsyncFunction and PostDLAdjustmentFunction,
+''' posting handlers (.16's PostDLInvoiceAsyncFunction and PostDLAdjustmentFunction,
 ''' .11's PostDLReceiptAddAsync); and what those handlers call on the ledger.
 ''' </summary>
 Partial Public Class ContactLedgerViewModelCollection

@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 ''' <summary>
-''' What the invoice's first-commit loaders call (.2's GetItemAsync/EnsureItemLoadedAsync/
+''' What the invoice's loaders call (.2's GetItemAsync/EnsureItemLoadedAsync/
 ''' GetLinkedTablesAsync over ViewModelHelper, .3's UpdateLKDataAsync, .9's EnsureDebtorLoadedAsync
 ''' and its child-list loaders over FillComboChildListAsync), written on this program's proxies and
 ''' collections.

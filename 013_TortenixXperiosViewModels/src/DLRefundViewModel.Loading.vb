@@ -3,7 +3,7 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 ''' <summary>
-''' What the refund's first-commit read calls (DLRefundViewModel.GetItemAsync, .2.2): its loading
+''' What the refund's read calls (DLRefundViewModel.GetItemAsync, .2.2): its loading
 ''' flag, its linked lists and its load-complete step, the record read through its lookup, and its
 ''' lines read by the refund's TransID.
 ''' </summary>
