@@ -45,7 +45,7 @@ namespace Infragistics.Controls.Navigation
         {
             // A null or empty name while nothing is being set falls through to the full refresh
             // below.
-            if (this._innerPropertyBeingSet != null && ((string)(e.PropertyName)) == ((string)(this._innerPropertyBeingSet)))
+            if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
             {
                 return;
             }
