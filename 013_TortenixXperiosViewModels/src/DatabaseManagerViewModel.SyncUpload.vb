@@ -8,7 +8,7 @@ Imports Zendevio.DataProxy
 Partial Public Class DatabaseManagerViewModel
     Inherits BaseViewModel
 
-    Partial Friend NotInheritable Class u
+    Partial Friend NotInheritable Class SyncUpload
 
         ''' <summary>
         ''' The progress bar stays visible until the upload has been awaited. Each progress callback
