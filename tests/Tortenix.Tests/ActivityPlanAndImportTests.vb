@@ -10,7 +10,7 @@ Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
 Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 Imports Xunit
 
-' Issue 16's activity plan jobs through 013's view models against the data server's stand-in
+' The activity plan jobs through 013's view models against the data server's stand-in
 ' (stubs/DataServer), with the state a picked database leaves set up as DatabaseManagerViewModel
 ' sets it (as ViewModelDataTests does): a school's card and its schedule
 ' (ActivityPlanViewModelCollection), where a plan is added and committed through the schedule's own

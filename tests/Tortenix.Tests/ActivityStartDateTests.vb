@@ -11,11 +11,11 @@ Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports Xunit
 
-' The activity cards' first-commit loads that came back (issue 16): a group member's start date
-' defined through its own command (the member lookup's ExecuteGlobalCommandAsync), a hire's
-' remission evidence, a study member's and a tuition application's item loads, and a teacher opened
-' through its contact card; 013's view models against the data server's stand-in (stubs/DataServer),
-' the picked database set up as DatabaseManagerViewModel leaves it (as TeacherCourseTests does).
+' The activity cards' loads: a group member's start date defined through its own command (the
+' member lookup's ExecuteGlobalCommandAsync), a hire's remission evidence, a study member's and a
+' tuition application's item loads, and a teacher opened through its contact card; 013's view models
+' against the data server's stand-in (stubs/DataServer), the picked database set up as
+' DatabaseManagerViewModel leaves it (as TeacherCourseTests does).
 <Collection("LocalDatabase")>
 Public Class ActivityStartDateTests
     Inherits XperiosStandInTests

@@ -10,7 +10,7 @@ Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
 Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 Imports Xunit
 
-' Issue 25: a contact chosen from the console's Contacts > Contact list, its tabs and the ledger's
+' A contact chosen from the console's Contacts > Contact list, its tabs and the ledger's
 ' jobs on them (an invoice's payments, Post Invoice with its lines, Email Credit Link) and the
 ' refund approval task, through 013's view models as the console joins them, against the data
 ' server's stand-in. The views are stand-ins that take their data context; questions are answered Yes.

@@ -9,7 +9,7 @@ Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
 Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports Xunit
 
-' Issue 26 (a partial of ActivityPlanAndImportTests, sharing its set-up): plans added and committed
+' A partial of ActivityPlanAndImportTests, sharing its set-up: plans added and committed
 ' through the schedule's own keys get their year's term sessions in the diary (DiariseNewActivityAsync,
 ' DiaryManager.Diarise), stored with the card's save.
 Partial Public Class ActivityPlanAndImportTests
@@ -83,7 +83,7 @@ Partial Public Class ActivityPlanAndImportTests
 
 End Class
 
-' Issue 26: the console's Dashboard button opens the user's dashboard with the user's parts; Setup >
+' The console's Dashboard button opens the user's dashboard with the user's parts; Setup >
 ' Dashboard Item lists the items its filter finds; 057's room and message proxies store 059's rooms
 ' and posts in the data server's stand-in and read them back.
 <Collection("LocalDatabase")>

@@ -9,7 +9,7 @@ Imports Tortenix.Xperios.Shared.DataProxy
 Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
-' The activities' fees (issue 17): a hire, a group membership and the invoice recalculation ask
+' The activities' fees: a hire, a group membership and the invoice recalculation ask
 ' 013's view models for CalculateValuesAsync, which post the activity's values through 039's
 ' CalculationManagerProxy to the data server's stand-in (stubs/DataServer, in process on a free
 ' 127.0.0.1 port). The rates, charges, discount codes and VAT codes are rows stored there first,

@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
-' Issue 34: a membership's fee worked out from its card's record, and a stored query run through the
+' A membership's fee worked out from its card's record, and a stored query run through the
 ' query screen's RunQuery (ExtractDataViewModel) against the data server's stand-in, which runs its
 ' select read-only on the key's database.
 <Collection("LocalDatabase")>
@@ -12,7 +12,7 @@ Public Class InvoiceQueryDiaryTests
     Inherits XperiosStandInTests
 
     Public Sub New()
-        MyBase.New("issue34", 700000)
+        MyBase.New("invoicequery", 700000)
     End Sub
 
     Private Async Function UntilAsync(Condition As Func(Of Boolean), Message As String) As Task
@@ -126,7 +126,7 @@ Public Class InvoiceQueryDiaryTests
 
 End Class
 
-' Issue 34: an invoice's Outstanding on the debtor's card (ContactLedgerTests' set-up): its value
+' An invoice's Outstanding on the debtor's card (ContactLedgerTests' set-up): its value
 ' less the receipts and authorised credits allocated to it.
 Partial Public Class ContactLedgerTests
 
@@ -159,7 +159,7 @@ Partial Public Class ContactLedgerTests
 
 End Class
 
-' Issue 34: Diarise ("Diarise from this Session forward") on a school's schedule opened again after its
+' Diarise ("Diarise from this Session forward") on a school's schedule opened again after its
 ' plan was committed and saved (ActivityPlanAndImportTests' set-up): the calendar's session chosen as the
 ' view hands it on (030 ucDiaryDisplay's SelectedActivitiesChanged, through ScheduleCommandConverter, to
 ' the schedule's ScheduleCommand).

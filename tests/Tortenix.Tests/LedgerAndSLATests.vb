@@ -10,7 +10,7 @@ Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
 Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 Imports Xunit
 
-' The ledger's and the SLA list's restored jobs (issue 16) through 013's view models against the
+' The ledger's and the SLA list's jobs through 013's view models against the
 ' data server's stand-in (stubs/DataServer): a debtor's contact card opened on its ledger, whose
 ' toolbar keys reach ContactLedgerViewModelCollection, and a school's SLA chosen in its list. The
 ' state a picked database leaves is set up as DatabaseManagerViewModel sets it (as

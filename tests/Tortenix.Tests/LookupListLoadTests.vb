@@ -5,7 +5,7 @@ Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
 ''' <summary>
-''' Issue 43: a lookup list whose table holds a row, opened from the menu of the console started
+''' A lookup list whose table holds a row, opened from the menu of the console started
 ''' against the data server's stand-in (stubs/DataServer), loads with nothing current.
 ''' </summary>
 <Collection("LocalDatabase")>
@@ -13,7 +13,7 @@ Public Class LookupListLoadTests
     Inherits XperiosConsoleStandInTests
 
     Public Sub New()
-        MyBase.New("issue43", 890000, "k.moss@alder.example", "Kit", "Moss")
+        MyBase.New("lookuplist", 890000, "k.moss@alder.example", "Kit", "Moss")
     End Sub
 
     ''' <summary>

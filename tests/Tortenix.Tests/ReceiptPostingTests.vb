@@ -3,7 +3,7 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
-' Issue 43: the ledger's Post Receipt with a payment schedule chosen (RestoredLedgerTests' set-up): the
+' The ledger's Post Receipt with a payment schedule chosen (OpenDebtorInvoiceAsync's set-up): the
 ' receipt is stored on account as the dialog gives it, numbered, and pays the schedule's default line.
 Partial Public Class LedgerAndSLATests
 

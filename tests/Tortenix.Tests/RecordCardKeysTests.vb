@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
 ''' <summary>
-''' Issue 45: a record card's toolbar shows the card's own keys as its state asks (043
+''' A record card's toolbar shows the card's own keys as its state asks (043
 ''' RecordCardBaseViewModel.ShowToolBarTool), Xperios' and V5's alike, and V5's Study card hands its
 ''' members' keys on to its member collection.
 ''' </summary>
@@ -13,7 +13,7 @@ Public Class RecordCardKeysTests
     Inherits XperiosConsoleStandInTests
 
     Public Sub New()
-        MyBase.New("issue45", 890000, "k.moss@alder.example", "Kit", "Moss")
+        MyBase.New("cardkeys", 890000, "k.moss@alder.example", "Kit", "Moss")
     End Sub
 
     ''' <summary>The keys the toolbar shows once refreshed, as the view binds ToolBarItemVisible.</summary>
@@ -60,7 +60,7 @@ Public Class RecordCardKeysTests
 
 End Class
 
-''' <summary>Issue 45 on V5's cards, on V5JobsTests' start.</summary>
+''' <summary>The same record card keys on V5's cards, on V5JobsTests' start.</summary>
 <Collection("LocalDatabase")>
 Public Class V5RecordCardKeysTests
     Implements IDisposable

@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
 ''' <summary>
-''' Issue 28: a report of the menu run as its screen's Display Report runs it (PreviewReportAsync): its
+''' A report of the menu run as its screen's Display Report runs it (PreviewReportAsync): its
 ''' definition read from the embedded .rptx, its query's rows read from the data server's stand-in
 ''' (SQLManager/ExecuteSelectQuery), and its pages made; the test reads the text the pages show.
 ''' </summary>

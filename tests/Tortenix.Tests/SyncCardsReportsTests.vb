@@ -12,7 +12,7 @@ Imports SyncCacheManagerProxy = Tortenix.Xperios.Shared.DataProxy.SyncCacheManag
 Imports Xunit
 
 ''' <summary>
-''' Issue 38, as a new user meets it against the data server's stand-in (stubs/DataServer): the
+''' The program as a new user meets it against the data server's stand-in (stubs/DataServer): the
 ''' console's start (the pick, the first sync that fills the new cache and builds the menu), record
 ''' cards opened from the menu and added through their toolbar, and the report screens' rows.
 ''' </summary>
@@ -21,7 +21,7 @@ Public Class SyncCardsReportsTests
     Inherits XperiosConsoleStandInTests
 
     Public Sub New()
-        MyBase.New("issue38", 880000, "r.lane@fenwick.example", "Rae", "Lane")
+        MyBase.New("newuser", 880000, "r.lane@fenwick.example", "Rae", "Lane")
     End Sub
 
     ''' <summary>

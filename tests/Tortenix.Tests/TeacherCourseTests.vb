@@ -11,7 +11,7 @@ Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports Xunit
 
-' A teacher's courses (issue 16): loaded with the teacher's card and saved with it, through 013's
+' A teacher's courses: loaded with the teacher's card and saved with it, through 013's
 ' TeacherViewModel on a contact card against the data server's stand-in (stubs/DataServer), the
 ' picked database set up as DatabaseManagerViewModel leaves it (as ViewModelDataTests does).
 <Collection("LocalDatabase")>

@@ -9,7 +9,7 @@ Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 Imports Xunit
 
 ''' <summary>
-''' Issue 44: withdrawal requests as the portal leaves them (an application of status R with the
+''' Withdrawal requests as the portal leaves them (an application of status R with the
 ''' date the pupil asks to leave on) decided from the console's Tasks, Authorise Withdrawal Requests
 ''' (the task's view on PupilActivityViewModelCollection in WithdrawalRequest mode), and a group
 ''' card's member list offering Withdrawal, against the data server's stand-in. The views are
