@@ -11,10 +11,10 @@ Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports Xunit
 
-' Round 4 (HSM): a group membership's and a study membership's own save (SaveDataAsync, through the
-' kind's UpdateAsync and its proxy) against the data server's stand-in (stubs/DataServer).
+' A group membership's and a study membership's own save (SaveDataAsync, through the kind's
+' UpdateAsync and its proxy) against the data server's stand-in (stubs/DataServer).
 <Collection("LocalDatabase")>
-Public Class Round4HSMTests
+Public Class MembershipSaveTests
     Inherits XperiosStandInTests
 
     Private ReadOnly PupilID As Guid = Guid.NewGuid
@@ -22,7 +22,7 @@ Public Class Round4HSMTests
     Private ReadOnly VATCodeID As Guid = Guid.NewGuid
 
     Public Sub New()
-        MyBase.New("round4hsm", 600000)
+        MyBase.New("membershipsave", 600000)
     End Sub
 
     <Fact>

@@ -4,10 +4,9 @@ Imports Tortenix.Xperios.ViewModels
 Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
 Imports Xunit
 
-' Issue 16, round 2 (013 audition/event/group classes): an event's room picker (EventViewModel.17
-' GetAvailableLK, its first-commit room branch back) offers the unarchived rooms of the event's own
-' venue only.
-Public Class Round2AETests
+' An event's room picker (EventViewModel.17 GetAvailableLK, its room branch) offers the unarchived
+' rooms of the event's own venue only.
+Public Class EventRoomPickerTests
 
     <Fact>
     Public Sub AnEventsRoomPickerOffersTheUnarchivedRoomsOfItsVenue()

@@ -2,14 +2,14 @@ Imports Infragistics.Documents.Excel
 Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
-' Round 6, the import sheet's columns: 030's SpreadsheetImportViewModel (which does not load under
-' Mono, see Round5ImportTests) maps a column, by its heading in row 3, for every property of the
-' sheet's record type but those whose Import attribute says InternalColumn, and stops with "Can't
-' find column" where a heading is missing. So each template the program hands out for filling
-' (SaveTemplateFile of DataImportViewModel, DatabaseManagerViewModel and AddPupilManagerViewModel
-' copies it out of 013's resources) carries the name and version the reader checks and a heading
-' for each such column, in the type's order.
-Public Class Round6ReaderTests
+' The import sheet's columns: 030's SpreadsheetImportViewModel (which does not load under Mono, see
+' ActivityPlanAndImportTests' pupil import) maps a column, by its heading in row 3, for every
+' property of the sheet's record type but those whose Import attribute says InternalColumn, and
+' stops with "Can't find column" where a heading is missing. So each template the program hands out
+' for filling (SaveTemplateFile of DataImportViewModel, DatabaseManagerViewModel and
+' AddPupilManagerViewModel copies it out of 013's resources) carries the name and version the reader
+' checks and a heading for each such column, in the type's order.
+Public Class ImportTemplateTests
 
     <Fact>
     Public Sub EachImportTemplateHeadsEveryColumnItsSheetReads()

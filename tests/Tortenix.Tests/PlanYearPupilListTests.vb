@@ -11,14 +11,13 @@ Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports Xunit
 
-' Issue 16, round 2 (pupil activities): the first-commit body of
-' PupilActivityViewModelCollection.PupilActivityLookupByActivityPlanAsync, the pupil list an activity
-' plan's year loads (ActivityPlanViewModel.LoadPupilListLookupAsync): the year's diary with its
-' owners and event delegates read, and its tuition applications listed, through 013's view models
-' on the picked database's local cache (filled as the sync fills it), the data server's stand-in
-' behind it.
+' Pupil activities: PupilActivityViewModelCollection.PupilActivityLookupByActivityPlanAsync, the
+' pupil list an activity plan's year loads (ActivityPlanViewModel.LoadPupilListLookupAsync): the
+' year's diary with its owners and event delegates read, and its tuition applications listed, through
+' 013's view models on the picked database's local cache (filled as the sync fills it), the data
+' server's stand-in behind it.
 <Collection("LocalDatabase")>
-Public Class Round2PATests
+Public Class PlanYearPupilListTests
     Inherits XperiosStandInTests
 
     Public Sub New()

@@ -11,14 +11,14 @@ Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports Xunit
 
-' Issue 16, round 4, TuitionApplicantViewModel: a transferred application shows the application it
+' TuitionApplicantViewModel: a transferred application shows the application it
 ' was transferred from (.47.2 TransferedFrom_TuitionApplicantLK, its select run in the background),
 ' an application in activity draws its plan's calendar from its diary (.52.2 LoadDiaryAsync), and
 ' one whose remission asks for evidence loads it (.52.2 LoadTuitionApplicantRemissionEvidenceAsync),
 ' through 013's TuitionApplicantViewModel against the data server's stand-in (stubs/DataServer), the
 ' picked database set up as DatabaseManagerViewModel leaves it.
 <Collection("LocalDatabase")>
-Public Class Round4TATests
+Public Class TuitionApplicationCardTests
     Inherits XperiosStandInTests
 
     Public Sub New()
