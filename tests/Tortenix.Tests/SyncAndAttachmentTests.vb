@@ -12,15 +12,15 @@ Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports Xunit
 
-' Jobs whose first-commit bodies came back (issue 16), run through 013's view models against the
-' data server's stand-in (stubs/DataServer), with the state a picked database leaves set up as
-' DatabaseManagerViewModel sets it (as ViewModelDataTests does).
+' A sync's reload of the console's bank holidays and the attachment lookup, run through 013's view
+' models against the data server's stand-in (stubs/DataServer), with the state a picked database
+' leaves set up as DatabaseManagerViewModel sets it (as ViewModelDataTests does).
 <Collection("LocalDatabase")>
-Public Class RestoredJobsTests
+Public Class SyncAndAttachmentTests
     Inherits XperiosStandInTests
 
     Public Sub New()
-        MyBase.New("restored", 300000)
+        MyBase.New("syncjobs", 300000)
     End Sub
 
     ''' <summary>

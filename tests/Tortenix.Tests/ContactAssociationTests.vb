@@ -4,14 +4,14 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
-' Jobs of first-commit methods that came back (issue 16), through 013's view models against the
-' data server's stand-in, with the state a picked database leaves.
+' A contact's association added and saved with it, through 013's view models against the data
+' server's stand-in, with the state a picked database leaves.
 <Collection("LocalDatabase")>
-Public Class RestoredMethodsTests
+Public Class ContactAssociationTests
     Inherits XperiosStandInTests
 
     Public Sub New()
-        MyBase.New("restored", 200000)
+        MyBase.New("association", 200000)
     End Sub
 
     ''' <summary>

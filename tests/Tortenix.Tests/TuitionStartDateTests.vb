@@ -11,12 +11,12 @@ Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports Xunit
 
-' A tuition application's start date change (issue 16, TuitionApplicantViewModel.52.2
+' A tuition application's start date change (TuitionApplicantViewModel.52.2
 ' DefineEditStartDateAsync): the new date posted to the diary service, which reschedules the pupil's
 ' diary from it, through 013's TuitionApplicantViewModel against the data server's stand-in
 ' (stubs/DataServer), the picked database set up as DatabaseManagerViewModel leaves it.
 <Collection("LocalDatabase")>
-Public Class RestoredTATests
+Public Class TuitionStartDateTests
     Inherits XperiosStandInTests
 
     Private ReadOnly ApplicantID As Guid = Guid.NewGuid

@@ -11,12 +11,12 @@ Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports Xunit
 
-' Issue 16, activity plans (group AP): the first-commit body of
-' ActivityPlanViewModel.LoadCurrentYearActivityPlanYearLookupAsync, the load an activity picked on the
-' schedule makes of its plan's years for the academic year shown, through 013's view models on the
-' picked database's local cache (filled as the sync fills it), the data server's stand-in behind it.
+' Activity plans: ActivityPlanViewModel.LoadCurrentYearActivityPlanYearLookupAsync, the load an
+' activity picked on the schedule makes of its plan's years for the academic year shown, through
+' 013's view models on the picked database's local cache (filled as the sync fills it), the data
+' server's stand-in behind it.
 <Collection("LocalDatabase")>
-Public Class RestoredAPTests
+Public Class PlanYearsLoadTests
     Inherits XperiosStandInTests
 
     Public Sub New()
