@@ -4,15 +4,15 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
-' The fuller first-commit copies built for issue 31 whose jobs had no test: the report discipline
-' card's technique and comment lists following the items ticked in its lookup lists, run from 013's
-' view model against the data server's stand-in with the customer's database picked.
+' The report discipline card's technique and comment lists following the items ticked in its lookup
+' lists, run from 013's view model against the data server's stand-in with the customer's database
+' picked.
 <Collection("LocalDatabase")>
-Public Class FullerCopiesCTests
+Public Class ReportDisciplineCardTests
     Inherits XperiosStandInTests
 
     Public Sub New()
-        MyBase.New("fullerc", 720000)
+        MyBase.New("discipline", 720000)
     End Sub
 
     <Fact>

@@ -5,18 +5,18 @@ Imports Tortenix.Xperios.ViewModels
 Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports Xunit
 
-' The pupil activities' cards whose loaders are the fuller first-commit copies (issue 31): an
-' audition application's items and booker, an exam application's pupil and booker, an event
-' booking's booker and a hire's term 4 and 6 invoice lines, read against the data server's
-' stand-in (records) and the local lookup store (lookup rows, as the sync leaves them).
+' The loaders of the pupil activities' cards: an audition application's items and booker, an exam
+' application's pupil and booker, an event booking's booker and a hire's term 4 and 6 invoice lines,
+' read against the data server's stand-in (records) and the local lookup store (lookup rows, as the
+' sync leaves them).
 <Collection("LocalDatabase")>
-Public Class FullerCopiesBTests
+Public Class PupilActivityCardLoadTests
     Inherits XperiosStandInTests
 
     Private ReadOnly Booker As New ContactModel With {.ContactID = Guid.NewGuid, .ContactName = "Ann Booker"}
 
     Public Sub New()
-        MyBase.New("fullerb", 700000)
+        MyBase.New("activityloads", 700000)
     End Sub
 
     ''' <summary>

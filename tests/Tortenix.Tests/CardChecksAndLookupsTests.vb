@@ -4,16 +4,16 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
-' The fuller first-commit copies built for issue 31 (the consultation event's save check, the ledger
-' adjustment's load, the study member's save, the journal's invoice lookup, the membership's invitation
-' lookup) and the membership's fee reaching its card (issue 27), each run from 013's view models
-' against the data server's stand-in with the customer's database picked.
+' The consultation event's save check, the ledger adjustment's load, the study member's save, the
+' journal's invoice lookup, the membership's invitation lookup and the membership's fee reaching its
+' card, each run from 013's view models against the data server's stand-in with the customer's
+' database picked.
 <Collection("LocalDatabase")>
-Public Class FullerCopiesATests
+Public Class CardChecksAndLookupsTests
     Inherits XperiosStandInTests
 
     Public Sub New()
-        MyBase.New("fullera", 700000)
+        MyBase.New("cardchecks", 700000)
     End Sub
 
     <Fact>
