@@ -9,8 +9,8 @@ Imports Tortenix.Xperios.ViewModels
 Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
 Imports Xunit
 
-' Issue 16, round 5 (a partial of ActivityPlanAndImportTests, sharing its set-up): importing a pupil
-' sheet in a plan's Add Pupil dialog. The dialog's Import File key reads the chosen sheet through the
+' A partial of ActivityPlanAndImportTests, sharing its set-up: importing a pupil sheet in a plan's
+' Add Pupil dialog. The dialog's Import File key reads the chosen sheet through the
 ' ISpreadsheetImportViewModel the program binds (ProcessImport, ProcessImportExcel) and lists a pupil
 ' for each row, its subject, gender and teaching group matched against the dialog's lookups. The
 ' program binds 030's SpreadsheetImportViewModel, which does not load under Mono: its base class
