@@ -2,9 +2,9 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
-' Issue 16, round 4: a ledger journal entry opened again from the row the ledger list builds it
-' from (DLJournalViewModel.GetItemAsync's first-commit body, over LoadDataAsync), after it was
-' saved from its own view model, with LedgerAndSLATests' set-up.
+' A ledger journal entry opened again from the row the ledger list builds it from
+' (DLJournalViewModel.GetItemAsync, over LoadDataAsync), after it was saved from its own view model,
+' with LedgerAndSLATests' set-up.
 Partial Public Class LedgerAndSLATests
 
     <Fact>

@@ -3,9 +3,9 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
-' Issue 16, round 2: the ledger toolbar's Email Invoice Link back on its first-commit handler
-' (ContactLedgerViewModelCollection.SendPrintInvoiceEmailAsync over ContactActivityProxy's due
-' invoice mail), pressed on a debtor's contact card with RestoredLedgerTests' set-up.
+' The ledger toolbar's Email Invoice Link (ContactLedgerViewModelCollection.SendPrintInvoiceEmailAsync
+' over ContactActivityProxy's due invoice mail), pressed on a debtor's contact card with
+' OpenDebtorInvoiceAsync's set-up.
 Partial Public Class LedgerAndSLATests
 
     <Fact>

@@ -4,9 +4,9 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
-' The ledger toolbar's posting keys brought back on their first-commit handlers (issue 16), pressed
-' on a debtor's contact card as LedgerAndSLATests presses ReAllocate, with its set-up (a picked
-' database, the stand-in server, the card opened from the console's list).
+' The ledger toolbar's posting keys, pressed on a debtor's contact card as LedgerAndSLATests presses
+' ReAllocate, with its set-up (a picked database, the stand-in server, the card opened from the
+' console's list).
 Partial Public Class LedgerAndSLATests
 
     ''' <summary>

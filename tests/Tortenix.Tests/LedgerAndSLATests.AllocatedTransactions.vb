@@ -3,9 +3,8 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
-' Issue 16 item 4: an invoice's allocated transactions (DLInvoiceViewModel.RelatedTransactions) back on
-' their first-commit body, read on a debtor's contact card opened on its ledger as LedgerAndSLATests
-' opens it.
+' An invoice's allocated transactions (DLInvoiceViewModel.RelatedTransactions), read on a debtor's
+' contact card opened on its ledger as LedgerAndSLATests opens it.
 Partial Public Class LedgerAndSLATests
 
     <Fact>
