@@ -60,7 +60,7 @@ Public Class ActivityStartDateTests
         Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim MemberID = Guid.NewGuid
         Using Proxy As New DiaryProxy
-            Dim Saved = Await Proxy.UpdateDiaryModelAsync(New DiaryModel With {.DiaryID = Guid.NewGuid, .Owner = MemberID, .ContactCategory = 512, .ActivityPlanYear = Guid.NewGuid, .StartDateTime = New Date(2025, 10, 13, 16, 0, 0), .Subject = "Choir"})
+            Dim Saved = Await Proxy.UpdateDiaryModelAsync(New DiaryModel With {.DiaryID = Guid.NewGuid, .Owner = MemberID, .ContactCategory = XperiosEnums.ContactCategoryEnum.Pupil, .ActivityPlanYear = Guid.NewGuid, .StartDateTime = New Date(2025, 10, 13, 16, 0, 0), .Subject = "Choir"})
             Assert.True(Saved.Success, Saved.ErrorContext?.Message)
         End Using
         Dim Activities = NewContactCard().PupilActivityViewModelCollection

@@ -144,7 +144,7 @@ Public Class ContactLedgerTests
         Await StoreInvoicesAsync(Autumn, Spring)
         Using Proxy As New DLReceiptProxy
             Assert.True((Await Proxy.UpdateDLReceiptModelListAsync(New List(Of DLReceiptModel) From {
-                New DLReceiptModel With {.TransID = Guid.NewGuid, .TransNo = 7, .TransType = 520, .Debtor = Stored.Debtor.ContactID, .TransValue = 50, .Status = "A", .InvoiceTransID = Autumn.TransID}})).Success)
+                New DLReceiptModel With {.TransID = Guid.NewGuid, .TransNo = 7, .TransType = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt, .Debtor = Stored.Debtor.ContactID, .TransValue = 50, .Status = "A", .InvoiceTransID = Autumn.TransID}})).Success)
         End Using
         Await StartConsoleAsync()
         Dim Ledger = Await ChooseDebtorTabAsync(Await OpenContactAsync(Stored.Debtor), DebtorViewModel.TabIndexEnum.TabInvoices)

@@ -117,7 +117,7 @@ Public Class DorbeNorTests
                         Dim Dev = Msg.ReadString()
                         Dim Pwd = Msg.ReadString()
                         Dim Reply = Numbered(SelvatorMsgType.SELVATOR_MONITOR_START_RSP, Msg.InvokeID)
-                        Reply.AddDword(If(Dev = m_Device AndAlso Pwd = m_Password, 0UI, 1UI))
+                        Reply.AddDword(If(Dev = m_Device AndAlso Pwd = m_Password, SelvatorAPI.VLNOERR, 1UI))
                         Reply.AddDword(7)
                         Reply.AddString(Dev)
                         Reply.AddDword(0)
@@ -130,7 +130,7 @@ Public Class DorbeNorTests
                         End SyncLock
                         m_CallCount += 1
                         Dim Reply = Numbered(SelvatorMsgType.SELVATOR_MAKE_CALL_RSP, Msg.InvokeID)
-                        Reply.AddDword(0)
+                        Reply.AddDword(SelvatorAPI.VLNOERR)
                         Reply.AddOid(CallOid(m_CallCount))
                         SendTo(From, Reply)
                 End Select

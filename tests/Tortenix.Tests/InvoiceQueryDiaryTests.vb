@@ -137,7 +137,7 @@ Partial Public Class ContactLedgerTests
         Await StoreInvoicesAsync(Fees)
         Using Proxy As New DLReceiptProxy
             Assert.True((Await Proxy.UpdateDLReceiptModelListAsync(New List(Of DLReceiptModel) From {
-                New DLReceiptModel With {.TransID = Guid.NewGuid, .TransNo = 501, .TransType = 520, .Debtor = Stored.Debtor.ContactID, .TransValue = 50, .Status = "A", .InvoiceTransID = Fees.TransID}})).Success)
+                New DLReceiptModel With {.TransID = Guid.NewGuid, .TransNo = 501, .TransType = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt, .Debtor = Stored.Debtor.ContactID, .TransValue = 50, .Status = "A", .InvoiceTransID = Fees.TransID}})).Success)
         End Using
         ' Credits hold negative values, as the card's Post Adjustment Credit stores them; one still
         ' pending takes nothing off.

@@ -23,11 +23,11 @@ Partial Public Class LedgerAndSLATests
         Using Proxy As New DLInvoiceProxy
             Assert.True((Await Proxy.UpdateDLInvoiceModelListAsync(New List(Of DLInvoiceModel) From {Fees, Other})).Success)
         End Using
-        Dim Paid As New DLReceiptModel With {.TransID = Guid.NewGuid, .TransNo = 8, .TransDate = Date.Today.AddDays(-5), .TransType = 520, .Debtor = Debtor.ContactID, .TransValue = 50, .Status = "A", .InvoiceTransID = Fees.TransID}
+        Dim Paid As New DLReceiptModel With {.TransID = Guid.NewGuid, .TransNo = 8, .TransDate = Date.Today.AddDays(-5), .TransType = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt, .Debtor = Debtor.ContactID, .TransValue = 50, .Status = "A", .InvoiceTransID = Fees.TransID}
         Using Proxy As New DLReceiptProxy
             Assert.True((Await Proxy.UpdateDLReceiptModelListAsync(New List(Of DLReceiptModel) From {Paid})).Success)
         End Using
-        Dim Refused As New DLRefundModel With {.TransID = Guid.NewGuid, .TransNo = 9, .TransDate = Date.Today.AddDays(-2), .TransType = 560, .Debtor = Debtor.ContactID, .TransValue = 20, .Status = "R", .InvoiceTransID = Fees.TransID}
+        Dim Refused As New DLRefundModel With {.TransID = Guid.NewGuid, .TransNo = 9, .TransDate = Date.Today.AddDays(-2), .TransType = XperiosEnums.TransTypeEnum.DebtorLedgerRefund, .Debtor = Debtor.ContactID, .TransValue = 20, .Status = "R", .InvoiceTransID = Fees.TransID}
         Using Proxy As New DLRefundProxy
             Assert.True((Await Proxy.UpdateDLRefundModelListAsync(New List(Of DLRefundModel) From {Refused})).Success)
         End Using

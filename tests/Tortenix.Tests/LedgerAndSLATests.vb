@@ -147,7 +147,7 @@ Public Class LedgerAndSLATests
         Using Proxy As New DLInvoiceProxy
             Assert.True((Await Proxy.UpdateDLInvoiceModelListAsync(New List(Of DLInvoiceModel) From {Autumn, Spring})).Success)
         End Using
-        Dim Paid As New DLReceiptModel With {.TransID = Guid.NewGuid, .TransNo = 7, .TransType = 520, .Debtor = Debtor.ContactID, .TransValue = 90, .Status = "A", .InvoiceTransID = Autumn.TransID}
+        Dim Paid As New DLReceiptModel With {.TransID = Guid.NewGuid, .TransNo = 7, .TransType = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt, .Debtor = Debtor.ContactID, .TransValue = 90, .Status = "A", .InvoiceTransID = Autumn.TransID}
         Using Proxy As New DLReceiptProxy
             Assert.True((Await Proxy.UpdateDLReceiptModelListAsync(New List(Of DLReceiptModel) From {Paid})).Success)
         End Using

@@ -73,8 +73,8 @@ Public Class PupilCardTests
         Await UntilAsync(Function() TryCast(CType(Console.DisplayContainerViewModel.MainDisplayPanel.View, XperiosConsoleTests.TestView).DataContext, ContactViewModel) IsNot Added, "The pupil's card did not load")
         Dim Card = CType(Console.DisplayContainerViewModel.RecordCardViewModel, ContactViewModel)
         Assert.Equal(Added.ContactID, Card.ContactID)
-        Card.SelectedTabIndex = 7
-        Await Card.TabIndexChangedAsync(7)
+        Card.SelectedTabIndex = ContactViewModel.TabIndexEnum.Pupil
+        Await Card.TabIndexChangedAsync(ContactViewModel.TabIndexEnum.Pupil)
         Assert.Equal(New Date?(New Date(2015, 3, 14)), Card.PupilViewModel.DOB)
         Assert.Equal("Female", Card.PupilViewModel.Gender_GenderDsc)
         Assert.Empty(Answers.Errors)

@@ -27,7 +27,7 @@ Public Class V5EventDelegateTests
         Await V5.OpenAsync(Console, "Events", "Event")
         Dim Card = CType(Console.CollectionDisplayContainerViewModel.RecordCardViewModel, EventViewModel)
         Card.MenuBarButtonCommand.Execute("AddRecord")
-        Await V5.WaitUntilAsync(Function() Card.ItemModel IsNot Nothing AndAlso Card.ItemModel.IsAdded AndAlso Card.ServiceType_ServiceTypeCategory = 2, "the new event")
+        Await V5.WaitUntilAsync(Function() Card.ItemModel IsNot Nothing AndAlso Card.ItemModel.IsAdded AndAlso Card.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Events, "the new event")
         Card.EventDsc = "Summer Concert"
         Card.MenuBarButtonCommand.Execute("SaveRecord")
         Await V5.WaitUntilAsync(Function() Not Card.Modified, "the event saved")
