@@ -10,7 +10,7 @@ Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
 Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 Imports Xunit
 
-' Issue 25: a contact chosen from the console's Contacts > Contact list, its tabs and the ledger's
+' A contact chosen from the console's Contacts > Contact list, its tabs and the ledger's
 ' jobs on them (an invoice's payments, Post Invoice with its lines, Email Credit Link) and the
 ' refund approval task, through 013's view models as the console joins them, against the data
 ' server's stand-in. The views are stand-ins that take their data context; questions are answered Yes.
@@ -144,7 +144,7 @@ Public Class ContactLedgerTests
         Await StoreInvoicesAsync(Autumn, Spring)
         Using Proxy As New DLReceiptProxy
             Assert.True((Await Proxy.UpdateDLReceiptModelListAsync(New List(Of DLReceiptModel) From {
-                New DLReceiptModel With {.TransID = Guid.NewGuid, .TransNo = 7, .TransType = 520, .Debtor = Stored.Debtor.ContactID, .TransValue = 50, .Status = "A", .InvoiceTransID = Autumn.TransID}})).Success)
+                New DLReceiptModel With {.TransID = Guid.NewGuid, .TransNo = 7, .TransType = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt, .Debtor = Stored.Debtor.ContactID, .TransValue = 50, .Status = "A", .InvoiceTransID = Autumn.TransID}})).Success)
         End Using
         Await StartConsoleAsync()
         Dim Ledger = Await ChooseDebtorTabAsync(Await OpenContactAsync(Stored.Debtor), DebtorViewModel.TabIndexEnum.TabInvoices)
