@@ -711,7 +711,7 @@ namespace DorbeNor
 					}
 					m_evReadWrite.Reset();
 					// A message queued just before the reset would otherwise wait for an unrelated wake-up.
-					if (Queue.Synchronized(m_SendQueue).Count > 0)
+					if (PendingSendMessages() > 0)
 					{
 						m_evReadWrite.Set();
 					}
