@@ -139,10 +139,17 @@ Public Module CustomExtensions
         For Each command As DbCommand In commands
             For Each para As DbParameter In command.Parameters
                 Dim v As String = ""
+                If para.Value Is DBNull.Value Then
+                    v = "NULL"
+                Else
                 Select Case para.DbType
                     Case DbType.AnsiString, DbType.Binary, DbType.Guid, DbType.String, DbType.AnsiStringFixedLength, DbType.StringFixedLength
                         ' Embedded quotes are doubled, so O'Neil becomes 'O''Neil'.
-                        v = String.Format("'{0}'", para.Value.ToString.Replace("'", "''"))
+                        If TypeOf para.Value Is Byte() Then
+                            v = "0x" & BitConverter.ToString(CType(para.Value, Byte())).Replace("-", "")
+                        Else
+                            v = String.Format("'{0}'", para.Value.ToString.Replace("'", "''"))
+                        End If
 
                     Case DbType.Boolean
                         If CBool(para.Value) Then
@@ -163,8 +170,13 @@ Public Module CustomExtensions
                     Case Else
                         v = String.Format("'{0}'", para.Value.ToString)
                 End Select
+                End If
+                Dim typeName As String = para.GetSqlDbType
+                If para.DbType = DbType.String OrElse para.DbType = DbType.AnsiString OrElse para.DbType = DbType.Binary Then
+                    typeName &= "(max)"
+                End If
                 ' Gives one line per parameter, for example "declare @p0 Int set @p0 = 5".
-                l.Add(String.Format("declare {0} {1} set {0} = {2}", para.ParameterName, para.GetSqlDbType, v))
+                l.Add(String.Format("declare {0} {1} set {0} = {2}", para.ParameterName, typeName, v))
             Next
 
             l.Add(command.CommandText)
