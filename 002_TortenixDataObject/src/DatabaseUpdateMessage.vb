@@ -42,7 +42,7 @@ Public Class DatabaseUpdateMessage
     End Sub
 
     Public Overrides Function ToString() As String
-        Return String.Format("{0} - {1}", DateTime.Now, Message)
+        Return String.Format("{0} - {1}", LogDate, Message)
     End Function
 
 End Class
