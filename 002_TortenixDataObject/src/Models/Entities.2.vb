@@ -62,7 +62,7 @@ Public Class Entities
 
             ' Identify all the objects that have been changed and create audit entries for them.
             For Each ObjectStateEntry As Data.Objects.ObjectStateEntry In _
-                Me.ObjectStateManager.GetObjectStateEntries(EntityState.Unchanged Or EntityState.Modified Or EntityState.Added)
+                Me.ObjectStateManager.GetObjectStateEntries(EntityState.Unchanged Or EntityState.Modified Or EntityState.Added Or EntityState.Deleted)
 
                 ' Search all these entities for the entity currently being checked.
                 If (GetType(IRecordCard).IsAssignableFrom(ObjectStateEntry.Entity.GetType)) AndAlso _
@@ -105,14 +105,14 @@ Public Class Entities
                                 Next
 
                                 LogChildEntities(UpdateContext, TheNewAuditEntry, YY, tblAuditEntriesList)
-                                tblAuditEntriesList.Add(TheNewAuditEntry)
+                                If Not tblAuditEntriesList.Contains(TheNewAuditEntry) Then tblAuditEntriesList.Add(TheNewAuditEntry)
 
 
                             Case EntityState.Deleted
 
                                 TheNewAuditEntry.EntryType = "D"
                                 LogChildEntities(UpdateContext, TheNewAuditEntry, YY, tblAuditEntriesList)
-                                tblAuditEntriesList.Add(TheNewAuditEntry)
+                                If Not tblAuditEntriesList.Contains(TheNewAuditEntry) Then tblAuditEntriesList.Add(TheNewAuditEntry)
 
                             Case EntityState.Modified
                                 ' Only properties the context marks as modified are recorded. For
@@ -138,7 +138,7 @@ Public Class Entities
                                 Next
 
                                 LogChildEntities(UpdateContext, TheNewAuditEntry, YY, tblAuditEntriesList)
-                                tblAuditEntriesList.Add(TheNewAuditEntry)
+                                If Not tblAuditEntriesList.Contains(TheNewAuditEntry) Then tblAuditEntriesList.Add(TheNewAuditEntry)
 
                             ' A record whose own fields are unchanged but which reports HasChanges
                             ' gets a "U" entry with no field values. Only its related entities are
