@@ -773,7 +773,9 @@ Public Class tblAssessment
                 tblPupilProvisions.Remove(Entity)
                 Return True
             Case GetType(tblTeacherActivity)
-                tblTeacherActivityByFromAssessment.Remove(Entity)
+                If Not tblTeacherActivityByFromAssessment.Remove(Entity) Then
+                    tblTeacherActivityByToAssessment.Remove(Entity)
+                End If
                 Return True
             Case GetType(tblTeacherActivity)
                 tblTeacherActivityByToAssessment.Remove(Entity)
