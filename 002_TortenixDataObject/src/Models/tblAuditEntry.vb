@@ -88,7 +88,7 @@ Namespace Models
                         ' DBNull shows as "" in its column.
                         Me.AddModifiedRecordFieldEntryString(fieldName, OriginalValue.ToString, NewValue.ToString)
                     Case (GetType(Boolean))
-                        Me.AddModifiedRecordFieldEntryString(fieldName, Me.GetBoolString(CBool(OriginalValue)), Me.GetBoolString(CBool(NewValue)))
+                        Me.AddModifiedRecordFieldEntryString(fieldName, If(IsDBNull(OriginalValue), "", Me.GetBoolString(CBool(OriginalValue))), If(IsDBNull(NewValue), "", Me.GetBoolString(CBool(NewValue))))
                     Case (GetType(Date)), (GetType(DateTime?))
                         Dim d1 As Date? = Nothing
                         If Not IsDBNull(OriginalValue) Then
