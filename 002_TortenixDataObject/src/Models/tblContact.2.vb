@@ -15,6 +15,7 @@ Namespace Models
             Select Case Entity.GetType
                 Case GetType(tblActivityPlan)
                     Me.tblActivityPlanByCustomerContactID.Remove(Entity)
+                    Me.tblActivityPlanByVenueContactID.Remove(Entity)
                     ' True only means the type matched. The result of Remove is ignored, so True
                     ' is also returned when the entity was not in the collection.
                     Return True
@@ -35,12 +36,14 @@ Namespace Models
                     Return True
                 Case GetType(tblContactActivity)
                     Me.tblContactActivityByContactID.Remove(Entity)
+                    Me.tblContactActivityByRecipient.Remove(Entity)
                     Return True
                 Case GetType(tblContactActivity)
                     Me.tblContactActivityByRecipient.Remove(Entity)
                     Return True
                 Case GetType(tblContactAssociation)
                     Me.tblContactAssociationByParentContactID.Remove(Entity)
+                    Me.tblContactAssociationByChildContactID.Remove(Entity)
                     Return True
                 Case GetType(tblContactAssociation)
                     Me.tblContactAssociationByChildContactID.Remove(Entity)
@@ -77,6 +80,7 @@ Namespace Models
                     Return True
                 Case GetType(tblOpportunity)
                     Me.tblOpportunityByContactID.Remove(Entity)
+                    Me.tblOpportunityByAccountID.Remove(Entity)
                     Return True
                 Case GetType(tblOpportunity)
                     Me.tblOpportunityByAccountID.Remove(Entity)
@@ -98,6 +102,8 @@ Namespace Models
                     Return True
                 Case GetType(tblSchool)
                     Me.tblSchoolByPrimaryContactID.Remove(Entity)
+                    Me.tblSchoolBySecondaryContactID.Remove(Entity)
+                    Me.tblSchoolByThirdContactID.Remove(Entity)
                     Return True
                 Case GetType(tblSchool)
                     Me.tblSchoolBySecondaryContactID.Remove(Entity)
@@ -116,6 +122,8 @@ Namespace Models
                     Return True
                 Case GetType(tblDebtor)
                     Me.tblDebtorByPrimaryContactID.Remove(Entity)
+                    Me.tblDebtorBySecondaryContactID.Remove(Entity)
+                    Me.tblDebtorByThirdContactID.Remove(Entity)
                     Return True
                 Case GetType(tblDebtor)
                     Me.tblDebtorBySecondaryContactID.Remove(Entity)
