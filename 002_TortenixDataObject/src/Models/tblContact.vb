@@ -249,7 +249,11 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.UserContact) = eContactCategory.UserContact
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.UserContact
+                If value Then
+                    ContactCategory = ContactCategory Or eContactCategory.UserContact
+                Else
+                    ContactCategory = ContactCategory And Not eContactCategory.UserContact
+                End If
             End Set
         End Property
 
@@ -259,7 +263,7 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.Debtor) = eContactCategory.Debtor
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.Debtor
+                ContactCategory = If(value, ContactCategory Or eContactCategory.Debtor, ContactCategory And Not eContactCategory.Debtor)
             End Set
         End Property
 
@@ -268,7 +272,7 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.Creditor) = eContactCategory.Creditor
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.Creditor
+                ContactCategory = If(value, ContactCategory Or eContactCategory.Creditor, ContactCategory And Not eContactCategory.Creditor)
             End Set
         End Property
 
@@ -277,7 +281,7 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.School) = eContactCategory.School
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.School
+                ContactCategory = If(value, ContactCategory Or eContactCategory.School, ContactCategory And Not eContactCategory.School)
             End Set
         End Property
 
@@ -286,7 +290,7 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.Centre) = eContactCategory.Centre
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.Centre
+                ContactCategory = If(value, ContactCategory Or eContactCategory.Centre, ContactCategory And Not eContactCategory.Centre)
             End Set
         End Property
 
@@ -295,7 +299,7 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.Teacher) = eContactCategory.Teacher
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.Teacher
+                ContactCategory = If(value, ContactCategory Or eContactCategory.Teacher, ContactCategory And Not eContactCategory.Teacher)
             End Set
         End Property
 
@@ -304,7 +308,7 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.ParentGuardian) = eContactCategory.ParentGuardian
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.ParentGuardian
+                ContactCategory = If(value, ContactCategory Or eContactCategory.ParentGuardian, ContactCategory And Not eContactCategory.ParentGuardian)
             End Set
         End Property
 
@@ -313,7 +317,7 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.Prospect) = eContactCategory.Prospect
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.Prospect
+                ContactCategory = If(value, ContactCategory Or eContactCategory.Prospect, ContactCategory And Not eContactCategory.Prospect)
             End Set
         End Property
 
@@ -322,7 +326,7 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.GeneralContact) = eContactCategory.GeneralContact
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.GeneralContact
+                ContactCategory = If(value, ContactCategory Or eContactCategory.GeneralContact, ContactCategory And Not eContactCategory.GeneralContact)
             End Set
         End Property
 
@@ -331,7 +335,7 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.isPupil) = eContactCategory.isPupil
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.isPupil
+                ContactCategory = If(value, ContactCategory Or eContactCategory.isPupil, ContactCategory And Not eContactCategory.isPupil)
             End Set
         End Property
 
@@ -340,7 +344,7 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.isEmployee) = eContactCategory.isEmployee
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.isEmployee
+                ContactCategory = If(value, ContactCategory Or eContactCategory.isEmployee, ContactCategory And Not eContactCategory.isEmployee)
             End Set
         End Property
 
@@ -349,7 +353,7 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.isBank) = eContactCategory.isBank
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.isBank
+                ContactCategory = If(value, ContactCategory Or eContactCategory.isBank, ContactCategory And Not eContactCategory.isBank)
             End Set
         End Property
 
@@ -358,7 +362,7 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.isNTD) = eContactCategory.isNTD
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.isNTD
+                ContactCategory = If(value, ContactCategory Or eContactCategory.isNTD, ContactCategory And Not eContactCategory.isNTD)
             End Set
         End Property
 
@@ -367,7 +371,7 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.isNTC) = eContactCategory.isNTC
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.isNTC
+                ContactCategory = If(value, ContactCategory Or eContactCategory.isNTC, ContactCategory And Not eContactCategory.isNTC)
             End Set
         End Property
 
@@ -376,7 +380,7 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.isRepairer) = eContactCategory.isRepairer
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.isRepairer
+                ContactCategory = If(value, ContactCategory Or eContactCategory.isRepairer, ContactCategory And Not eContactCategory.isRepairer)
             End Set
         End Property
 
@@ -385,7 +389,7 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.isGroup) = eContactCategory.isGroup
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.isGroup
+                ContactCategory = If(value, ContactCategory Or eContactCategory.isGroup, ContactCategory And Not eContactCategory.isGroup)
             End Set
         End Property
 
@@ -394,7 +398,7 @@ Namespace Models
                 Return (ContactCategory And eContactCategory.isGovernor) = eContactCategory.isGovernor
             End Get
             Set(value As Boolean)
-                ContactCategory = ContactCategory Or eContactCategory.isGovernor
+                ContactCategory = If(value, ContactCategory Or eContactCategory.isGovernor, ContactCategory And Not eContactCategory.isGovernor)
             End Set
         End Property
 
@@ -456,10 +460,9 @@ Namespace Models
                 Dim nameAndAddressText As System.Text.StringBuilder = New System.Text.StringBuilder()
 
 
-                ' Address already ends with a newline when it is not empty, so this second
-                ' AppendLine leaves a blank line at the end.
+                ' Address already ends with a newline when it is not empty.
                 nameAndAddressText.AppendLine(Name)
-                nameAndAddressText.AppendLine(Address)
+                nameAndAddressText.Append(Address)
 
                 Return nameAndAddressText.ToString
 
@@ -477,19 +480,19 @@ Namespace Models
                 ' "", "Leeds", "" and "LS1" give "1 High St, Leeds, LS1".
                 If Not AddressLine1 = "" Then Address.Append(AddressLine1)
                 If Not AddressLine2 = "" Then
-                    Address.Append(", ")
+                    If Address.Length > 0 Then Address.Append(", ")
                     Address.Append(AddressLine2)
                 End If
                 If Not Town = "" Then
-                    Address.Append(", ")
+                    If Address.Length > 0 Then Address.Append(", ")
                     Address.Append(Town)
                 End If
                 If Not County = "" Then
-                    Address.Append(", ")
+                    If Address.Length > 0 Then Address.Append(", ")
                     Address.Append(County)
                 End If
                 If Not PostCode = "" Then
-                    Address.Append(", ")
+                    If Address.Length > 0 Then Address.Append(", ")
                     Address.Append(PostCode)
                 End If
 
