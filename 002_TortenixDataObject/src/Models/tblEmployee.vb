@@ -21,12 +21,14 @@ Namespace Models
 
         Public ReadOnly Property RecordCardDsc As String Implements IRecordCard.RecordCardDsc
             Get
-                ' Rebuilds ContactName from its parts on every read, so the description always
+                ' Builds the name from its parts on every read, so the description always
                 ' reflects the latest edits. For example, Title "Dr", FirstName "A" and LastName
-                ' "B" give "Dr A B", and an empty Title still leaves the leading space. This needs
-                ' tblContact to be set, and it is cleared once the entity moves to Deleted.
-                tblContact.ContactName = tblContact.Title & " " & tblContact.FirstName & " " & tblContact.LastName
-                Return tblContact.ContactName
+                ' "B" give "Dr A B", and an empty Title still leaves the leading space. When
+                ' tblContact is not set, as once the entity moves to Deleted, it is empty.
+                If tblContact Is Nothing Then
+                    Return String.Empty
+                End If
+                Return tblContact.Title & " " & tblContact.FirstName & " " & tblContact.LastName
             End Get
         End Property
 
