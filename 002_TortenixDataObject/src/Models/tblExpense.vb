@@ -552,10 +552,10 @@ Public Class tblExpense
 
     Public Function RemoveEntityFromCollection(Entity As IObjectWithChangeTracker) As Boolean Implements IRecordCard.RemoveEntityFromCollection
         Dim EntityType As Type = Entity.GetType
-        If EntityType Is GetType(tblParameterAccounting) Then
+        If EntityType Is GetType(tblParameterAccounting) AndAlso tblParameterAccountingByBankChargesExp.Contains(Entity) Then
             tblParameterAccountingByBankChargesExp.Remove(Entity)
             Return True
-        ElseIf EntityType Is GetType(tblParameterAccounting) Then
+        ElseIf EntityType Is GetType(tblParameterAccounting) AndAlso tblParameterAccountingByBankInterestPaidExp.Contains(Entity) Then
             tblParameterAccountingByBankInterestPaidExp.Remove(Entity)
             Return True
         ElseIf EntityType Is GetType(tblParameterAccounting) Then
