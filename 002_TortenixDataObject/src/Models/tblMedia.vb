@@ -127,8 +127,11 @@ Namespace Models
 
             Select Case Entity.GetType()
                 Case GetType(tblEventSection)
-                    tblEventSectionByEventSectionImage1.Remove(DirectCast(Entity, tblEventSection))
-                    Return True
+                    Dim section = DirectCast(Entity, tblEventSection)
+                    Return tblEventSectionByEventSectionImage1.Remove(section) OrElse
+                        tblEventSectionByEventSectionImage2.Remove(section) OrElse
+                        tblEventSectionByEventSectionImage3.Remove(section) OrElse
+                        tblEventSectionByEventSectionImage4.Remove(section)
                 Case GetType(tblEventSection)
                     tblEventSectionByEventSectionImage2.Remove(DirectCast(Entity, tblEventSection))
                     Return True
@@ -139,8 +142,10 @@ Namespace Models
                     tblEventSectionByEventSectionImage4.Remove(DirectCast(Entity, tblEventSection))
                     Return True
                 Case GetType(tblEvent)
-                    tblEventByEventImage.Remove(DirectCast(Entity, tblEvent))
-                    Return True
+                    Dim evt = DirectCast(Entity, tblEvent)
+                    Return tblEventByEventImage.Remove(evt) OrElse
+                        tblEventByPartner1Image.Remove(evt) OrElse
+                        tblEventByPartner2Image.Remove(evt)
                 Case GetType(tblEvent)
                     tblEventByPartner1Image.Remove(DirectCast(Entity, tblEvent))
                     Return True
