@@ -15,7 +15,7 @@ Public Class vwGroup
     Implements IObjectWithChangeTracker, INotifyPropertyChanged
 
     Public Function EntityKey() As Global.System.Guid Implements IObjectWithChangeTracker.EntityKey
-        Return _Department
+        Return _GroupId
     End Function
 
     ''' <summary>
