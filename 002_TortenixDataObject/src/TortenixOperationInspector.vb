@@ -25,6 +25,7 @@ Public Class TortenixOperationInspector
     Public Function Invoke(ByVal instance As Object, ByVal inputs() As Object, ByRef outputs() As Object) As Object Implements IOperationInvoker.Invoke
         '//------------------------------------------------------------------
         Dim ConnectionKey As Nullable(Of Guid)
+        Dim OriginalCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
 
         '//------------------------------------------------------------------
         ConnectionKey = Nothing
@@ -46,7 +47,11 @@ Public Class TortenixOperationInspector
         Dim Result As Object
         ' Runs after the culture is set, so formatting and parsing inside the operation use
         ' the caller's culture.
-        Result = originalInvoker.Invoke(instance, inputs, outputs)
+        Try
+            Result = originalInvoker.Invoke(instance, inputs, outputs)
+        Finally
+            System.Threading.Thread.CurrentThread.CurrentCulture = OriginalCulture
+        End Try
 
         Return Result
     End Function
