@@ -73,8 +73,8 @@ Public Class dtoDebtorLookup
         Get
             Dim NameAndAddressBuilder As New StringBuilder
             NameAndAddressBuilder.AppendLine(Name)
-            ' Address already ends with a line break, so the result ends with a blank line.
-            NameAndAddressBuilder.AppendLine(Address)
+            ' Address already ends with a line break when any part is set.
+            NameAndAddressBuilder.Append(Address)
             Return NameAndAddressBuilder.ToString
         End Get
     End Property
@@ -103,6 +103,7 @@ Public Class dtoDebtorLookup
                 AddressBuilder.Append(", ")
                 AddressBuilder.Append(PostCode)
             End If
+            If AddressLine1 = "" AndAlso AddressBuilder.Length > 0 Then AddressBuilder.Remove(0, 2)
             Return AddressBuilder.ToString
         End Get
     End Property
