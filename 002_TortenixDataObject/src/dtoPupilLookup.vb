@@ -71,22 +71,22 @@ Public Class dtoPupilLookup
 			End If
 
 			If AddressLine2 <> "" Then
-				result.Append(", ")
+				If result.Length > 0 Then result.Append(", ")
 				result.Append(AddressLine2)
 			End If
 
 			If Town <> "" Then
-				result.Append(", ")
+				If result.Length > 0 Then result.Append(", ")
 				result.Append(Town)
 			End If
 
 			If County <> "" Then
-				result.Append(", ")
+				If result.Length > 0 Then result.Append(", ")
 				result.Append(County)
 			End If
 
 			If PostCode <> "" Then
-				result.Append(", ")
+				If result.Length > 0 Then result.Append(", ")
 				result.Append(PostCode)
 			End If
 
@@ -100,7 +100,7 @@ Public Class dtoPupilLookup
 
 			result.AppendLine(Name)
 			' Address already ends with a line break when any part is set.
-			result.AppendLine(Address)
+			result.Append(Address)
 
 			Return result.ToString()        
 		End Get
