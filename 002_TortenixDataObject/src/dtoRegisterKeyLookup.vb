@@ -14,6 +14,6 @@ Public Class dtoRegisterKeyLookup
 	<DataMember(), DisplayName("Register Key Character")> Public Property RegisterKeyChar As String
 	<DataMember()> Public Property Present As Boolean
 	<DataMember(), DisplayName("Colour")> Public Property Colour As String
-	<DataMember(), DisplayName("Colour")> Public Property ColourHex As String
+	<DataMember(), DisplayName("Colour Hex")> Public Property ColourHex As String
 	<DataMember()> Public Property Archive As Boolean
 End Class
