@@ -207,13 +207,13 @@ Public Class Connection
                         End If
                     Case ConnectionTypeEnum.AccessDatabase
                         If SQLPassword = "" Then
-                            If Mid(FileName, FileName.Length - 5, 6).ToLower = ".accdb" Then
+                            If FileName.ToLower.EndsWith(".accdb") Then
                                 Return String.Format("Provider=Microsoft.ACE.OLEDB.12.0;Data Source={0};Persist Security Info=False", FileName)
                             Else
                                 Return String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0}", FileName)
                             End If
                         Else
-                            If Mid(FileName, FileName.Length - 5, 6).ToLower = ".accdb" Then
+                            If FileName.ToLower.EndsWith(".accdb") Then
                                 Return String.Format("Provider=Microsoft.ACE.OLEDB.12.0;Data Source={0};Jet OLEDB:Database Password={1}", FileName, SQLPassword)
                             Else
                                 Return String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};Jet OLEDB:Database Password={1}", FileName, SQLPassword)
