@@ -41,7 +41,7 @@ Public Class ConnectionSettings
     End Property
     Public Property ProxyPassword() As String
         Get
-            Return m_ProxyPassword
+            Return SimpleCrypt(m_ProxyPassword)
         End Get
         Set(ByVal value As String)
             m_ProxyPassword = SimpleCrypt(value)
