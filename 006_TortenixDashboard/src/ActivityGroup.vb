@@ -110,7 +110,7 @@ Public Class ActivityGroup
     ''' kept.
     ''' </summary>
     Function ActivityTypeLookup(ByVal ActivityTypeDsc As String) As List(Of dtoActivityTypeLookup)
-        Dim ActivityTypeLK As New DataObjectLookupBase(Of dtoActivityTypeLookup)
+        Dim ActivityTypeLK As DataObjectLookupBase(Of dtoActivityTypeLookup) = Nothing
         Dim Cache As New LookupBase(Of dtoActivityTypeLookup)(ConnectionKey)
         If Connector.ConnectorSharedData.isTortenixLive = False Then
             ActivityTypeLK = Cache.GetLookupCache("ActivityType")
