@@ -172,13 +172,16 @@ Partial Public Class ComboLookup
 
     ''' <summary>
     ''' Handlers are attached only to UltraCombo. LimitToList is read at the time of this call, so
-    ''' setting it after the lookup attaches no ItemNotInList handler. Handlers are added on every
-    ''' call and never removed here, so each repeated lookup on the same combo adds another run of
-    ''' them.
+    ''' setting it after the lookup attaches no ItemNotInList handler. Each handler is removed before
+    ''' it is added, so a repeated lookup on the same combo still leaves one of each attached.
     ''' </summary>
     Private Shared Sub AddValidation(ByVal cbx As UltraDropDownBase)
         If TypeOf cbx Is UltraCombo Then
-            If CType(cbx, UltraCombo).LimitToList Then AddHandler CType(cbx, UltraCombo).ItemNotInList, AddressOf cbx_ItemNotInList
+            If CType(cbx, UltraCombo).LimitToList Then
+                RemoveHandler CType(cbx, UltraCombo).ItemNotInList, AddressOf cbx_ItemNotInList
+                AddHandler CType(cbx, UltraCombo).ItemNotInList, AddressOf cbx_ItemNotInList
+            End If
+            RemoveHandler CType(cbx, UltraCombo).Resize, AddressOf cbx_Resize
             AddHandler CType(cbx, UltraCombo).Resize, AddressOf cbx_Resize
         End If
     End Sub
