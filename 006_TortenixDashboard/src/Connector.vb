@@ -313,6 +313,7 @@ Function GetBusinessType(ByVal BusinessType As Guid) As Tortenix.DataObject.Mode
     If tblBusinessType.HasChanges Then
       Client.UpdateBusinessType(ConnectionKey, UpdateContext, tblBusinessType)
       tblBusinessType.AcceptAllChanges()
+      CacheList.InvalidateCache("BusinessType")
 	End If
 End Sub
 Function BusinessTypeLookup(ByVal IncludeArchive As Boolean) As List(Of dtoBusinessTypeLookup)
@@ -420,7 +421,9 @@ Protected Overrides Function GetEndPoint() As System.ServiceModel.EndpointAddres
 End Function
 
 Function GetAssessment(ByVal Assessment As Guid) As Tortenix.DataObject.Models.tblAssessment
-    Return Client.GetAssessment(ConnectionKey, Assessment)
+    Dim oRet = Client.GetAssessment(ConnectionKey, Assessment)
+    oRet.StartTrackingAll()
+    Return oRet
   End Function
   ''' <summary>
   ''' The save is skipped when there are no changes. Changes are accepted only after the service
@@ -483,7 +486,9 @@ Protected Overrides Function GetEndPoint() As System.ServiceModel.EndpointAddres
 End Function
 
 Function GetAsset(ByVal Asset As Guid) As Tortenix.DataObject.Models.tblAsset
-    Return Client.GetAsset(ConnectionKey, Asset)
+    Dim oRet = Client.GetAsset(ConnectionKey, Asset)
+    oRet.StartTrackingAll()
+    Return oRet
   End Function
   ''' <summary>
   ''' The save is skipped when there are no changes. Changes are accepted only after the service
