@@ -182,7 +182,7 @@ Public Class Contact
         If (tblContactExisting.ContactCategory And tblContactNew.ContactCategory) <> tblContactNew.ContactCategory Then
             ' Category flags of the new record are added only when the existing record lacks at
             ' least one of them. Existing 1 and new 2 gives 3; existing 3 and new 2 stays 3.
-            tblContactExisting.ContactCategory += tblContactNew.ContactCategory
+            tblContactExisting.ContactCategory = tblContactExisting.ContactCategory Or tblContactNew.ContactCategory
         End If
 
         Return tblContactExisting
@@ -222,7 +222,7 @@ Public Class Contact
     End Function
 
     Function AccountContactLookup(ByVal IncludeArchive As Boolean, ByVal ParentID As Guid) As System.Collections.Generic.List(Of Tortenix.DataObject.dtoContactLookup)
-        Dim Result = Client.AccountContactLK(Me.ConnectionKey, False, ParentID)
+        Dim Result = Client.AccountContactLK(Me.ConnectionKey, IncludeArchive, ParentID)
 
         ' FullName is built on the client, and a blank first name drops that part. Title "Mr" with
         ' LastName "Smith" gives "Mr Smith".
