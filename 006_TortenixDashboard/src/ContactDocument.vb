@@ -37,6 +37,8 @@ Public Class ContactDocument
         ' Nothing is sent when the record has no tracked changes.
         If tblContactDocument.HasChanges = True Then
             Client.UpdateContactDocument(Me.ConnectionKey, UpdateContext, tblContactDocument)
+            ' Changes are accepted after a successful update so that only later edits count.
+            tblContactDocument.AcceptAllChanges()
         End If
     End Sub
 
