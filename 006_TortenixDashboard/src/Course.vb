@@ -91,7 +91,7 @@ Public Class Course
         Dim lkCourseModule As DataObjectLookupBase(Of dtoCourseModuleLookup) = Nothing
         Dim DAL As LookupBase(Of dtoCourseModuleLookup) = New LookupBase(Of dtoCourseModuleLookup)(ConnectionKey)
 
-        If Connector.ConnectorSharedData.isTortenixLive = False Then lkCourseModule = DAL.GetLookupCache("Course")
+        If Connector.ConnectorSharedData.isTortenixLive = False Then lkCourseModule = DAL.GetLookupCache("CourseModule")
 
         If lkCourseModule Is Nothing Then
             lkCourseModule = Client.CourseModuleLK(ConnectionKey)
