@@ -73,12 +73,14 @@ Public Class Customer
                     CurrentCustomer.UpdateType = CType(CustomerXML.Element(ElementName), Global.System.String)
                 Case "PaymentType"
                     CurrentCustomer.PaymentType = CType(CustomerXML.Element(ElementName), Global.System.String)
+                Case "CloudEnabled"
+                    CurrentCustomer.CloudEnabled = CType(CustomerXML.Element(ElementName), Global.System.Boolean)
                 Case "UseMailService"
                     CurrentCustomer.UseMailService = Nothing
                 Case "UseSMSReplyService"
                     CurrentCustomer.UseSMSReplyService = CType(CustomerXML.Element(ElementName), Global.System.Boolean)
                 Case "ZendevioContactID"
-                    CurrentCustomer.ZendevioContactID = CType(Nothing, Global.System.Guid)
+                    CurrentCustomer.ZendevioContactID = CType(CustomerXML.Element(ElementName), Global.System.Guid)
                 Case "TeacherTravelLicence"
                     CurrentCustomer.TeacherTravelLicence = CType(CustomerXML.Element(ElementName), Global.System.Boolean)
                 Case "ResourcePDALicence"
