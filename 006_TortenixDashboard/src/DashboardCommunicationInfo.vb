@@ -15,9 +15,9 @@ Public Class DashboardCommunicationInfo
         Dim lstCommunicationInfo As New List(Of CommunicationInfo)
 
         Select Case tblName.ToLower
-            Case "tblUser"
+            Case "tbluser"
 
-                lstCommunicationInfo.Add(New CommunicationInfo("tblUser", "tblContact", "UserID", CULng("UserID"), "Users", "UserName", "Position", "Email", CommunicationInfo.MenuTypeSelectionEnum.eMailAndSMS))
+                lstCommunicationInfo.Add(New CommunicationInfo("tblUser", "tblContact", "UserID", Nothing, "Users", "UserName", "Position", "Email", CommunicationInfo.MenuTypeSelectionEnum.eMailAndSMS))
         End Select
 
 
