@@ -122,7 +122,10 @@ Public Class DashboardMgr
             Message.Append("After clicking OK the Proxy settings form will be displayed, please check that these are also correct with your IT Support")
             CoreFunctions.ShowErrorMessage(Message.ToString, "Check Connection Settings")
             Using Win As New frmCredentials
-                If Win.ShowDialog = DialogResult.Cancel Then Return False
+                If Win.ShowDialog = DialogResult.Cancel Then
+                    TortenixUpdateInstance.Close()
+                    Return False
+                End If
             End Using
             TortenixUpdateInstance.GetConnectionState(IsConnected)
         Loop
