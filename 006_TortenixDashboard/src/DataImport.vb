@@ -286,7 +286,7 @@ Public Class DataImport
 								Me.ResourceType.ValidateResourceType(wRow, Me.ValidationResult, Me.m_ValidationData)
 							Case DataImportCommon.ImportType.Teacher
 								Me.Teacher.ValidateTeacher(wRow, Me.ValidationResult, Me.m_ValidationData)
-							Case DataImportCommon.ImportType.SchoolBilledSchedulesByTeacherTime, DataImportCommon.ImportType.SchoolSchedulesPayerBilled, DataImportCommon.ImportType.CentreSchedules, DataImportCommon.ImportType.AllowanceActivitySchool, DataImportCommon.ImportType.GroupSchedules, DataImportCommon.ImportType.AllowanceActivityCentre
+							Case DataImportCommon.ImportType.SchoolBilledSchedulesByTeacherTime, DataImportCommon.ImportType.SchoolBilledSchedulesPerPupil, DataImportCommon.ImportType.SchoolSchedulesPayerBilled, DataImportCommon.ImportType.CentreSchedules, DataImportCommon.ImportType.AllowanceActivitySchool, DataImportCommon.ImportType.GroupSchedules, DataImportCommon.ImportType.AllowanceActivityCentre
 								Me.Schedule.ValidateSchedule(wRow, Me.ValidationResult, Me.m_ValidationData)
 
 							Case DataImportCommon.ImportType.CentreTuition, DataImportCommon.ImportType.SchoolTuitionParentalBilled, DataImportCommon.ImportType.SchoolBilledTuitionPerPupil, DataImportCommon.ImportType.SchoolBilledTuitionByTeachTime
@@ -307,6 +307,8 @@ Public Class DataImport
 								Me.School.ValidateUpdateSchoolContactInfo(wRow, Me.ValidationResult, Me.m_ValidationData)
 							Case DataImportCommon.ImportType.WaitingList
 								Me.WaitingList.ValidateWaitingList(wRow, Me.ValidationResult, Me.m_ValidationData)
+							Case DataImportCommon.ImportType.Centre
+								ValidateCentre(wRow, Me.ValidationResult, Me.m_ValidationData)
 						End Select
 
 					End If
@@ -682,6 +684,7 @@ Public Class DataImport
 		Dim existingAreas As New List(Of DataObject.dtoAreaLookup)
 
 		For Each dr As KeyValuePair(Of Integer, DataImportField) In ValidationResult.ValidHeaders
+			i = dr.Key
 			Select Case dr.Value.FieldName.ToLower
 				Case "centrename"
 					If wRow.Cells(i).Value Is Nothing OrElse wRow.Cells(i).Value.ToString() = "" Then
@@ -689,19 +692,19 @@ Public Class DataImport
 					Else
 						CentreName = wRow.Cells(i).Value
 					End If
-				Case "schoolprimarycontacttitle"
+				Case "centremanagertitle"
 					If Not wRow.Cells(i).Value Is Nothing AndAlso wRow.Cells(i).Value.ToString() <> "" Then
 						hasManagerTitle = True
 						ManagerTitle = wRow.Cells(i).Value
 					End If
 
-				Case "schoolprimarycontactfirstname"
+				Case "centremanagerfirstname"
 					If Not wRow.Cells(i).Value Is Nothing AndAlso wRow.Cells(i).Value.ToString() <> "" Then
 						hasManagerFirstName = True
 						ManagerFirstName = wRow.Cells(i).Value
 					End If
 
-				Case "schoolprimarycontactlastname"
+				Case "centremanagerlastname"
 					If Not wRow.Cells(i).Value Is Nothing AndAlso wRow.Cells(i).Value.ToString() <> "" Then
 						hasManagerLastName = True
 						ManagerLastName = wRow.Cells(i).Value
@@ -860,6 +863,7 @@ Public Class DataImport
 					' Each centre is saved separately inside the loop, not as one batch at the
 					' end.
 					Centre2.UpdateCentre(updateContext, Centre)
+					centresArrayList.Add(New Tortenix.DataObject.dtoCentreLookup With {.Name = row("CentreName").ToString()})
 				End Using
 			Else
 				importResult.Information.Add(String.Format("Centre {0} already exists in the database and has not been imported", row("CentreName")))
