@@ -521,10 +521,10 @@ Public Class DataImportCommon
 
 			contact.FaxNo = If(contactDataRow(contactType & "FaxNo").ToString <> "0", contactDataRow(contactType & "FaxNo"), "")
 
-			contact.FaxNo = If(contactDataRow(contactType & "ManagerTitle").ToString <> "0", contactDataRow(contactType & "ManagerTitle"), "")
-			contact.FaxNo = If(contactDataRow(contactType & "ManagerFirstName").ToString <> "0", contactDataRow(contactType & "ManagerFirstName"), "")
-			contact.FaxNo = If(contactDataRow(contactType & "ManagerMiddleName").ToString <> "0", contactDataRow(contactType & "ManagerMiddleName"), "")
-			contact.FaxNo = If(contactDataRow(contactType & "ManagerLastName").ToString <> "0", contactDataRow(contactType & "ManagerLastName"), "")
+			contact.Title = If(contactDataRow(contactType & "ManagerTitle").ToString <> "0", contactDataRow(contactType & "ManagerTitle"), "")
+			contact.FirstName = If(contactDataRow(contactType & "ManagerFirstName").ToString <> "0", contactDataRow(contactType & "ManagerFirstName"), "")
+			contact.MiddleName = If(contactDataRow(contactType & "ManagerMiddleName").ToString <> "0", contactDataRow(contactType & "ManagerMiddleName"), "")
+			contact.LastName = If(contactDataRow(contactType & "ManagerLastName").ToString <> "0", contactDataRow(contactType & "ManagerLastName"), "")
 
 		End If
 
@@ -923,8 +923,8 @@ Public Class DataImportCommon
 					' subtracted. Example: 43831 gives 1 January 1900 plus 43829 days, which is 1
 					' January 2020. The offset is exact from serial 61 (1 March 1900) on. Any
 					' whole-number text, such as "5", is taken as a serial as well. This branch
-					' stores dd-MM-yyyy text, while the next branch stores the raw cell value.
-					drImport(importDataField.FieldName) = Format(New Date(1900, 1, 1).AddDays(nDate - 2), "dd-MM-yyyy")
+					' stores the Date, while the next branch stores the raw cell value.
+					drImport(importDataField.FieldName) = New Date(1900, 1, 1).AddDays(nDate - 2)
 				ElseIf Date.TryParse(cell.Value, dDate) Then
 					drImport(importDataField.FieldName) = cell.Value
 				End If
@@ -977,7 +977,7 @@ Public Class DataImportCommon
 			End If
 		End If
 
-		' Branch order and matching differ from ImportLookupDataCell. Here "centre" and
+		' Branch order and matching differ from ImportLookupDataCell. Here "centre", "group" and
 		' "groupname" must equal the field name exactly, "area" is tested only after "charge" and
 		' "assessment", and location, schoolname and activity fields get no lookup check. Keep the
 		' two methods in step when adding a lookup.
@@ -1014,7 +1014,7 @@ Public Class DataImportCommon
 				End If
 			End If
 
-		ElseIf dataimportfield.FieldName.ToLower = "groupname" Then
+		ElseIf dataimportfield.FieldName.ToLower = "group" OrElse dataimportfield.FieldName.ToLower = "groupname" Then
 
 			If cell.Value IsNot Nothing Then
 				If cell.Value.ToString <> "" Then
@@ -1040,13 +1040,14 @@ Public Class DataImportCommon
 
 			If cell.Value IsNot Nothing Then
 				If cell.Value.ToString <> "" Then
-					' WaitingList has no case here, although ImportLookupDataCell converts its
-					' charges from the per-pupil table. Other import types skip the charge check
+					' WaitingList charges are checked against the per-pupil table, matching
+					' ImportLookupDataCell. Other import types skip the charge check
 					' entirely.
 					Select Case m_ImportType
 						Case ImportType.CentreTuition,
 							 ImportType.SchoolTuitionParentalBilled,
-							 ImportType.SchoolBilledTuitionPerPupil
+							 ImportType.SchoolBilledTuitionPerPupil,
+							 ImportType.WaitingList
 
 							If HTuitionPerPupilCharges.Contains(cell.Value.ToString.ToLower) = False Then
 								ValidationResult.InvalidData.Add(getInvalidDataString(cell, dataimportfield, "This per pupil tuition charge could not be found in the database"))
@@ -1287,9 +1288,8 @@ Public Class DataImportCommon
 						If cell.Value IsNot Nothing Then
 							If Integer.TryParse(cell.Value.ToString, nDate) Then
 								' Serials are converted the same way as in ImportSimpleDataCell,
-								' so validation and import read numbers as the same date. The
-								' assignment turns the formatted text back into a Date.
-								dDate = Format(New Date(1900, 1, 1).AddDays(nDate - 2), "dd-MM-yyyy")
+								' so validation and import read numbers as the same date.
+								dDate = New Date(1900, 1, 1).AddDays(nDate - 2)
 							Else
 								Date.TryParse(cell.Value.ToString, dDate)
 							End If
@@ -2068,11 +2068,11 @@ Public Class DataImportCommon
 	End Function
 
 	''' <summary>
-	''' ColumnIndex and RowIndex are zero-based and are reported as stored, followed by the expected
-	''' type name.
+	''' ColumnIndex is zero-based and is reported as stored; RowIndex plus 1 gives the row Excel
+	''' shows. The expected type name follows.
 	''' </summary>
 	Private Function getInvalidDataString(cell As Infragistics.Documents.Excel.WorksheetCell, importField As DataImportField) As String
-		Return String.Format("ERROR - Invalid Data: {0} in column {1}({2}) at row {3}. Expected data type is {4}.", cell.Value.ToString, cell.ColumnIndex, importField.FieldName, cell.RowIndex, importField.DataType.Name)
+		Return String.Format("ERROR - Invalid Data: {0} in column {1}({2}) at row {3}. Expected data type is {4}.", cell.Value.ToString, cell.ColumnIndex, importField.FieldName, cell.RowIndex + 1, importField.DataType.Name)
 	End Function
 
 	''' <summary>
