@@ -99,26 +99,25 @@ Public Class DataImportDebtors
             If validHeader.Value.FieldName.ToLower = "payertitle" Then
                 If (wRow.Cells(PayerDetailsCount).Value Is Nothing OrElse wRow.Cells(PayerDetailsCount).Value.ToString = "") Then
                     validationResult.InvalidData.Add($"ERROR - Payer at Row {wRow.Index + 1} does not have a Title and this is required")
-                End If
-            End If
-            If validHeader.Value.FieldName.ToLower = "payertitle" Then
-                If (wRow.Cells(PayerDetailsCount).Value Is Nothing OrElse wRow.Cells(PayerDetailsCount).Value.ToString = "") Then
-                    validationResult.InvalidData.Add($"ERROR - Payer at Row {wRow.Index + 1} does not have a Title and this is required")
+                    ErrorCount += 1
                 End If
             End If
             If validHeader.Value.FieldName.ToLower = "payerlastname" Then
                 If (wRow.Cells(PayerDetailsCount).Value Is Nothing OrElse wRow.Cells(PayerDetailsCount).Value.ToString = "") Then
                     validationResult.InvalidData.Add($"ERROR - Payer at Row {wRow.Index + 1} does not have a Last Name and this is required")
+                    ErrorCount += 1
                 End If
             End If
             If validHeader.Value.FieldName.ToLower = "payeraddressline1" Then
                 If (wRow.Cells(PayerDetailsCount).Value Is Nothing OrElse wRow.Cells(PayerDetailsCount).Value.ToString = "") Then
                     validationResult.InvalidData.Add($"ERROR - Payer at Row {wRow.Index + 1} does not have an Address Line 1 and this is required")
+                    ErrorCount += 1
                 End If
             End If
             If validHeader.Value.FieldName.ToLower = "payerpostcode" Then
                 If (wRow.Cells(PayerDetailsCount).Value Is Nothing OrElse wRow.Cells(PayerDetailsCount).Value.ToString = "") Then
                     validationResult.InvalidData.Add($"ERROR - Payer at Row {wRow.Index + 1} does not have a Post Code and this is required")
+                    ErrorCount += 1
                 End If
             End If
 
@@ -131,6 +130,7 @@ Public Class DataImportDebtors
                 End Using
                 If foundDebtor IsNot Nothing Then
                     validationResult.InvalidData.Add($"ERROR - Payer at Row {wRow.Index + 1} has an Account No of {AccountNo} that is already used for a different payer")
+                    ErrorCount += 1
                 End If
             End If
 
@@ -172,6 +172,7 @@ Public Class DataImportDebtors
 
             Dim exists As Boolean = False
             Dim existingContact As Tortenix.DataObject.Models.tblContact = Nothing
+            Dim defaultAccountNo As String = Nothing
             'Set Debtor Details
             If DtRow("PayerAccountNo") IsNot Nothing AndAlso DtRow("PayerAccountNo").ToString <> "" Then
 
@@ -203,9 +204,7 @@ Public Class DataImportDebtors
                     AccNo = "0"
                 End If
 
-                For Each addDebt In AddDebtors
-                    addDebt.AccountNo = AccNo
-                Next
+                defaultAccountNo = AccNo
 
                 If Individual = True Then
 
@@ -310,6 +309,7 @@ Public Class DataImportDebtors
                 Dim RemissionFields() = New String() {"PayerSchoolRemission", "PayerCentreRemission", "PayerGroupRemission", "PayerResourceRemission", "PayerSubscriptionRemission"}
                 Dim NewDebtor = CType(DataImportCommon.setDebtorDetails(DtRow, RemissionFields, newContact.ContactID, Individual), Tortenix.DataObject.Models.tblDebtor)
                 NewDebtor.tblContactByDebtor = newContact
+                If defaultAccountNo IsNot Nothing Then NewDebtor.AccountNo = defaultAccountNo
                 AddDebtors.Add(NewDebtor)
                 'By Default the Payer at the time of running the report is actually the Debtor in the background.
 
@@ -382,7 +382,7 @@ Public Class DataImportDebtors
                 ' InvalidOperationException.
                 For Each addDebtor In AddDebtors.ToArray
 
-                    processProgressReporterMinor.SetProgress("Importing Debtors", SaveCount, 500)
+                    processProgressReporterMinor.SetProgress("Importing Debtors", SaveCount - recordCount, 500)
 
                     Using mDebtor As New Debtor(m_ConnectionKey)
                         mDebtor.UpdateDebtor(updateContext, addDebtor)
