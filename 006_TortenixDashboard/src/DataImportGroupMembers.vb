@@ -129,7 +129,7 @@ Public Class DataImportGroupMembers
 
         Dim columnNo As Integer = 0
         Dim mandatoryFieldCount As Integer = 0
-        Dim validationErrorCount As Integer = 0
+        Dim validationErrorCount As Integer = validationResult.InvalidData.Count
 
         Dim bAccountNoEntered As Boolean = False
 
@@ -207,10 +207,10 @@ Public Class DataImportGroupMembers
                     Try
                         ' Numeric cells are Excel 1900-system serial dates. 1 Jan 1900 plus
                         ' (serial - 2) days equals 30 Dec 1899 plus the serial, so 32 gives 31
-                        ' Jan 1900. Formatting to dd-MM-yyyy and parsing back drops any
-                        ' time-of-day fraction. A non-numeric value makes the subtraction
-                        ' throw, and the plain CDate below is tried instead.
-                        pupilDOB = CDate(Format(New DateTime(1900, 1, 1).AddDays(CDbl(wRow.Cells(columnNo).Value - 2)), "dd-MM-yyyy"))
+                        ' Jan 1900. Taking the Date part drops any time-of-day fraction.
+                        ' A non-numeric value makes the subtraction throw, and the plain
+                        ' CDate below is tried instead.
+                        pupilDOB = New DateTime(1900, 1, 1).AddDays(CDbl(wRow.Cells(columnNo).Value - 2)).Date
                     Catch ex As Exception
                         Try
                             pupilDOB = CDate(wRow.Cells(columnNo).Value)
@@ -383,6 +383,8 @@ Public Class DataImportGroupMembers
         If mandatoryFieldCount < DataImportCommon.GetNoOfRequiredColumns Then
             validationResult.InvalidData.Add("ERROR - column headers Group Name, Group Member Start Date, Pupil First Name, Last Name, Date Of Birth, Address Line 1 and Post Code are required.")
         End If
+
+        validationErrorCount = validationResult.InvalidData.Count - validationErrorCount
 
         If validationErrorCount = 0 Then
             validationData.ValidData.Add(wRow)
