@@ -34,6 +34,7 @@ Partial Public Class DataImportPupil
                 pupil.Append(wRow.Cells(columnCount).Value)
                 If wRow.Cells(columnCount).Value Is Nothing OrElse pupil.ToString = "" Then
                     validationResult.InvalidData.Add(String.Format("ERROR - Pupil at R{0} C{1} does not have a SurName and this is required", wRow.Index + 1, columnCount + 1))
+                    validationErrors += 1
                 End If
             End If
             If header.Value.FieldName.ToLower = "pupilfirstname" Then
@@ -43,6 +44,7 @@ Partial Public Class DataImportPupil
                 pupil.Append(wRow.Cells(columnCount).Value)
                 If wRow.Cells(columnCount).Value Is Nothing OrElse pupil.ToString = "" Then
                     validationResult.InvalidData.Add(String.Format("ERROR - Pupil at R{0} C{1} does not have a First Name and this is required", wRow.Index + 1, columnCount + 1))
+                    validationErrors += 1
                 End If
             End If
             columnCount += 1
@@ -140,6 +142,7 @@ Partial Public Class DataImportPupil
                 Using _KeyStage As New KeyStage(m_ConnectionKey)
                     _KeyStage.UpdateKeyStage(_updateContext, newKeyStage)
                 End Using
+                KeyStages.Add(newKeyStage)
             End If
             For Each existingYearGroup In YearGroups
                 If existingYearGroup.YearGroupDsc = row.Item("YearGroupDescription") Then
@@ -156,6 +159,7 @@ Partial Public Class DataImportPupil
                 Using _YearGroup As New YearGroup(m_ConnectionKey)
                     _YearGroup.UpdateYearGroup(_updateContext, newYearGroup)
                 End Using
+                YearGroups.Add(newYearGroup)
             End If
             For Each existingpupilOnlyGroup In PupilOnlyGroups
                 If existingpupilOnlyGroup.PupilOnlyGroupDsc = row.Item("PupilOnlyGroupDescription") Then
@@ -172,6 +176,7 @@ Partial Public Class DataImportPupil
                 Using _PupilOnlyGroup As New PupilOnlyGroup(m_ConnectionKey)
                     _PupilOnlyGroup.UpdatePupilOnlyGroup(_updateContext, newPupilonlyGroup)
                 End Using
+                PupilOnlyGroups.Add(newPupilonlyGroup)
             End If
             ' Matches on surname and first name only, so a second pupil with the same names is
             ' skipped and reported, not inserted.
