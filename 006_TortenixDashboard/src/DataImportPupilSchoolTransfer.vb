@@ -118,6 +118,7 @@ Public Class DataImportPupilSchoolTransfer
                                 'Update
                                 dataPupil.UpdatePupilSchool(updatecontext, PupilID, SchoolID, dateOfTransfer)
                             End If
+                            importResult.RecordsImported += 1
 
                         Else
                             ' DBNull.ToString() is empty, so a missing name becomes an empty
@@ -137,7 +138,6 @@ Public Class DataImportPupilSchoolTransfer
                 importResult.Information.Add(String.Format("School DFESNo {0} is not valid", drImport("PupilNewSchoolDFESNo")))
             End If
 
-            importResult.RecordsImported += 1
         Next
         ' Progress is cleared only after every row has been processed.
         processProgressReporter.ResetProgress()
