@@ -41,6 +41,7 @@ Public Class DataImportResourceLocation
                 ' number is 1-based.
                 If wRow.Cells(columnCount).Value Is Nothing OrElse wRow.Cells(columnCount).Value.ToString = "" Then
                     validationResult.InvalidData.Add(String.Format("ERROR - Resource Location at Row {0} does not have a Description and this is required", wRow.Index + 1))
+                    validationErrors += 1
                 End If
             End If
 
