@@ -64,16 +64,19 @@ Public Class DataImportResourceType
             If header.Value.FieldName.ToLower = "resourcetypedescription" Then
                 If wRow.Cells(columnCount).Value Is Nothing OrElse wRow.Cells(columnCount).Value.ToString = "" Then
                     validationResult.InvalidData.Add(String.Format("ERROR - Resource at Row {0} does not have a Resource Type and this is required", wRow.Index + 1))
+                    validationErrors += 1
                 End If
             End If
             If header.Value.FieldName.ToLower = "resourcegroupdescription" Then
                 If wRow.Cells(columnCount).Value Is Nothing OrElse wRow.Cells(columnCount).Value.ToString = "" Then
                     validationResult.InvalidData.Add(String.Format("ERROR - Resource at Row {0} does not have a Resource Group and this is required", wRow.Index + 1))
+                    validationErrors += 1
                 End If
             End If
             If header.Value.FieldName.ToLower = "resourcecategorydescription" Then
                 If wRow.Cells(columnCount).Value Is Nothing OrElse wRow.Cells(columnCount).Value.ToString = "" Then
                     validationResult.InvalidData.Add(String.Format("ERROR - Resource at Row {0} does not have a Resource Category and this is required", wRow.Index + 1))
+                    validationErrors += 1
                 End If
             End If
             columnCount += 1
