@@ -67,7 +67,7 @@ Public Class DataImportResources
     Public Sub ValidateResource(wRow As Infragistics.Documents.Excel.WorksheetRow, validationResult As DataImportValidationResult, validationData As ValidationData)
         Dim ResourceTypeHeader As Integer = 0
         Dim columnCount As Integer = 0
-        Dim validationErrors As Integer = 0
+        Dim validationErrors As Integer = validationResult.InvalidData.Count
 
         For Each header In validationResult.ValidHeaders
             If m_UseSerialNo Then
@@ -131,7 +131,7 @@ Public Class DataImportResources
         If ResourceTypeHeader < DataImportCommon.GetNoOfRequiredColumns Then
             validationResult.InvalidData.Add("ERROR - column headers Resource Serial Number or Ref ID and Resource Type are Required.")
         End If
-        If validationErrors = 0 Then
+        If validationResult.InvalidData.Count = validationErrors Then
             validationData.ValidData.Add(wRow)
         Else
             validationData.InvalidData.Add(wRow)
@@ -161,9 +161,12 @@ Public Class DataImportResources
         useResourceLocation = ParameterEducation.tblParameterEducation(m_ConnectionKey).UseResourceLocation
         DefaultResourceLocation = New Guid
         Using _ResourceLocation As New ResourceLocation(m_ConnectionKey)
-            ' Assumes at least one location exists. Element 0 becomes the default for every item
+            ' When a location exists, element 0 becomes the default for every item
             ' when locations are not in use. It is read even when they are.
-            DefaultResourceLocation = _ResourceLocation.ResourceLocationLookup(False)(0).ID
+            Dim resourceLocations = _ResourceLocation.ResourceLocationLookup(False)
+            If resourceLocations.Count > 0 Then
+                DefaultResourceLocation = resourceLocations(0).ID
+            End If
         End Using
 
         For Each row As DataRow In DTDataImport.Rows
