@@ -159,7 +159,7 @@ Public Class DataImportSchedule
         Dim teacherFirstname As String = ""
         Dim teacherLastName As String = ""
         Dim mandatoryFields As Integer = 0
-        Dim errorCount As Integer = 0
+        Dim errorCount As Integer = validationResult.InvalidData.Count
         ' Cells are read by position, so ValidHeaders must list the headers in worksheet
         ' column order, starting at the first column.
         For Each header In validationResult.ValidHeaders
@@ -229,7 +229,7 @@ Public Class DataImportSchedule
                     End If
                 End If
             End If
-            If header.Value.FieldName.ToLower = "charge" Then
+            If header.Value.FieldName.ToLower = "charge" AndAlso wRow.Cells(colCount).Value IsNot Nothing AndAlso wRow.Cells(colCount).Value.ToString <> "" Then
                 Dim Rate As tblActivityRate
                 Using ActivityRate As New ActivityRate(m_ConnectionKey)
                     ' Charges are matched with basis "T", the basis that teacher-time imports
@@ -289,7 +289,7 @@ Public Class DataImportSchedule
         End If
 
 
-        If errorCount = 0 Then
+        If validationResult.InvalidData.Count = errorCount Then
             validationData.ValidData.Add(wRow)
         Else
             validationData.InvalidData.Add(wRow)
