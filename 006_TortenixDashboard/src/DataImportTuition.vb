@@ -216,7 +216,7 @@ Public Class DataImportTuition
 
         Dim lessonName As String = ""
 
-        Dim recordCount As Integer = 0
+        Dim recordCount As Integer = validationResult.InvalidData.Count
 
         ' colid counts headers in the order they are enumerated and ignores the dictionary key.
         ' ValidHeaders must therefore list its fields in worksheet column order, starting at
@@ -248,9 +248,8 @@ Public Class DataImportTuition
                         ' allows for the serial counting from 1 and for the leap day Excel counts
                         ' in 1900. A serial of 2 lands on the base date, and each unit after it
                         ' adds one day. This holds for serials from 61 up; earlier serials map one
-                        ' day early. Formatting to dd-MM-yyyy drops any time fraction, and CDate
-                        ' then reads that text with the current culture.
-                        pupilDateOfBirth = CDate(Format(New Date(1900, 1, 1).AddDays(CDbl(wRow.Cells(colid).Value - 2)), "dd-MM-yyyy"))
+                        ' day early. Taking the Date part drops any time fraction.
+                        pupilDateOfBirth = New Date(1900, 1, 1).AddDays(CDbl(wRow.Cells(colid).Value - 2)).Date
                     Catch ex As Exception
                         ' Text or date cell values make the subtraction above throw, so they fall
                         ' through to a plain CDate. The row is flagged only when that also fails.
@@ -476,9 +475,9 @@ Public Class DataImportTuition
             End If
         End If
 
-        ' Problems found above go into validationResult.InvalidData. The row itself is routed only
-        ' by recordCount.
-        If recordCount = 0 Then
+        ' Problems found above go into validationResult.InvalidData. The row itself is routed by
+        ' whether that list grew beyond recordCount.
+        If validationResult.InvalidData.Count = recordCount Then
             validationData.ValidData.Add(wRow)
         Else
             validationData.InvalidData.Add(wRow)
@@ -612,10 +611,10 @@ Public Class DataImportTuition
 
                     If tblParameterEducation.UseCoachRoutes = True Then
                         If r("TuitionCoachRoute").ToString <> "0" AndAlso r("TuitionCoachRoute").ToString <> "" Then
-                            newTuition.LeaveReason = CType(r("TuitionCoachRoute"), Guid?)
+                            newTuition.CoachRoute = CType(r("TuitionCoachRoute"), Guid?)
                         End If
                         If r("TuitionCoachRouteStop").ToString <> "0" AndAlso r("TuitionCoachRouteStop").ToString <> "" Then
-                            newTuition.LeaveReason = CType(r("TuitionCoachRouteStop"), Guid?)
+                            newTuition.CoachRouteStop = CType(r("TuitionCoachRouteStop"), Guid?)
                         End If
                     End If
                     If m_ImportType = DataImportCommon.ImportType.SchoolTuitionParentalBilled OrElse m_ImportType = DataImportCommon.ImportType.CentreTuition Then
