@@ -104,6 +104,7 @@ Public Class DataImportWaitingList
                             School = schoolDac.GetSchoolByName(VenueName)
                             If School Is Nothing Then
                                 validationResult.InvalidData.Add(String.Format("ERROR - A Venue with name {0} does not exist in the database.", VenueName))
+                                Continue For
                             Else
                                 Contact = ContactFac.GetContact(School.SchoolID)
                             End If
@@ -141,6 +142,11 @@ Public Class DataImportWaitingList
 
             End Using
 
+            If Pupil Is Nothing OrElse Debtor Is Nothing OrElse Activity Is Nothing Then
+                validationResult.InvalidData.Add(String.Format("ERROR - The pupil, payer or activity for pupil {0} {1} does not exist in the database.", dr("PupilFirstName"), dr("PupilLastName")))
+                Continue For
+            End If
+
             'Get Subject - mandatory but can be null....
             Dim Subject As Guid = Nothing
             Subject = If(dr("Subject"), Nothing)
@@ -168,7 +174,7 @@ Public Class DataImportWaitingList
             tblPupilWaiting.Assessment = StartAssessment
             tblPupilWaiting.ActivityRate = Charge
             tblPupilWaiting.Remission = Remission
-            tblPupilWaiting.StartDate = dr("applicationdate")
+            tblPupilWaiting.StartDate = If(IsDBNull(dr("StartOnOrAfter")), dr("applicationdate"), dr("StartOnOrAfter"))
             ' Every imported entry gets this same fixed billing type, whatever the row holds.
             tblPupilWaiting.BillingType = Guid.Parse("D96574E9-C899-4D58-AA79-8F3F0557E9E0")
 
