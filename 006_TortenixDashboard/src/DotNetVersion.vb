@@ -34,7 +34,7 @@ Public Class DotNetVersion
                 For Each versionKeyName As String In ndpKey.GetSubKeyNames()
                     If (versionKeyName.StartsWith("v")) Then
 
-                        Dim versionKey As RegistryKey = ndpKey.OpenSubKey(versionKeyName)
+                        Using versionKey As RegistryKey = ndpKey.OpenSubKey(versionKeyName)
                         ' A missing Version value reads as "".
                         Dim name As String = DirectCast(versionKey.GetValue("Version", ""), String)
                         Dim sp As String = versionKey.GetValue("SP", "").ToString()
@@ -52,7 +52,7 @@ Public Class DotNetVersion
                             Continue For
                         End If
                         For Each subKeyName As String In versionKey.GetSubKeyNames()
-                            Dim subKey As RegistryKey = versionKey.OpenSubKey(subKeyName)
+                            Using subKey As RegistryKey = versionKey.OpenSubKey(subKeyName)
                             name = DirectCast(subKey.GetValue("Version", ""), String)
                             If name <> "" Then
                                 ' SP keeps the value read from the parent key unless the child key
@@ -69,7 +69,9 @@ Public Class DotNetVersion
                                     result.AppendLine(System.Convert.ToString(System.Convert.ToString("  ") + subKeyName + " ") + name)
                                 End If
                             End If
+                            End Using
                         Next subKeyName
+                        End Using
                     End If
                 Next versionKeyName
             End Using
