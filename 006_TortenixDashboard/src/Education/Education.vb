@@ -304,10 +304,10 @@ Public Module Education
             If pEducation.EPLookedAfterChild <> "" Then
                 If dr.Table.Columns.Contains(pEducation.EPLookedAfterChild) Then
                     If dr(pEducation.EPLookedAfterChild) IsNot DBNull.Value Then
-                        ' Only a value equal to 1 counts as looked after. A value that cannot be
+                        ' Only a value equal to 1, or a boolean true, counts as looked after. A value that cannot be
                         ' compared with a number, such as a letter, raises an exception, and the
                         ' whole pupil then fails through the Catch.
-                        If dr(pEducation.EPLookedAfterChild) = 1 Then
+                        If dr(pEducation.EPLookedAfterChild) = 1 OrElse (TypeOf dr(pEducation.EPLookedAfterChild) Is Boolean AndAlso CBool(dr(pEducation.EPLookedAfterChild))) Then
                             pupil.LookedAfterChild = True
                         Else
                             pupil.LookedAfterChild = False
