@@ -63,7 +63,7 @@ Public Class Employee
         If tblEmployee.BankSort.Trim = "" Then Return "Please enter the sort code"
         If tblEmployee.BankAcc.Trim = "" Then Return "Please enter the account number"
         If tblEmployee.BankName.Trim = "" Then Return "Please enter the Bank's name"
-        If tblEmployee.tblContact.LastName.Trim = "" Then Return "Please enter at least the Employee's last name"
+        If tblEmployee.tblContact Is Nothing OrElse tblEmployee.tblContact.LastName.Trim = "" Then Return "Please enter at least the Employee's last name"
         Return ""
 
     End Function
