@@ -9,9 +9,9 @@ Public Class EventsDateSorter : Implements IComparer
         Dim d1 As Date? = x.Value
         Dim d2 As Date? = y.Value
 
-        ' Undated items sort after dated ones. Two undated items return 1, not 0.
+        ' Undated items sort after dated ones. Two undated items compare equal.
         If Not d1.HasValue Then
-            Return 1
+            Return If(d2.HasValue, 1, 0)
         ElseIf Not d2.HasValue Then
             Return -1
         ElseIf d1 < d2 Then
