@@ -34,9 +34,9 @@ Partial Public Class ExternalSync
             If SequenceNo = 0 Then
                 ' The amount goes out in pence. CInt rounds halves to even and throws
                 ' OverflowException above Integer.MaxValue pence. For goods 12.50 and VAT 2.50
-                ' this writes 1500 padded to 00000000000001500. For a negative total the zeros go
-                ' in front of the minus sign, giving 000000000000-1500.
-                sb.Append(CInt((.GoodsValue + .VATValue) * 100).ToString.PadLeft(17, "0")) ' DETAILVALUE
+                ' this writes 1500 padded to 00000000000001500. For a negative total the minus
+                ' sign comes first, giving -0000000000001500.
+                sb.Append(CInt((.GoodsValue + .VATValue) * 100).ToString("00000000000000000;-0000000000000000")) ' DETAILVALUE
             Else
                 sb.Append(Space(17)) ' DETAILVALUE
             End If
@@ -174,7 +174,7 @@ Partial Public Class ExternalSync
                 sb.Append(Space(25)) 'ANALREF1 varchar(25)
                 sb.Append(Space(160)) ' DESC1 varchar(160)
                 sb.Append(Space(2)) ' TAXCODE varchar(2)
-                sb.Append(CInt((.GoodsValue + .VATValue) * 100).ToString.PadLeft(20, "0")) ' DETAILVALUE numeric(20,0)
+                sb.Append(CInt((.GoodsValue + .VATValue) * 100).ToString("00000000000000000000;-0000000000000000000")) ' DETAILVALUE numeric(20,0)
                 sb.Append("1") 'EXCHRATE numeric(20,0)
                 sb.Append(Space(25)) 'OURREF1 varchar(25)
                 sb.Append(Space(25)) 'OURREF2 varchar(25)
@@ -196,7 +196,7 @@ Partial Public Class ExternalSync
                 sb.Append(Space(1)) 'WORKOUTPNY numeric(20, 0)
                 ' The pence value is written a second time, again 20 wide. Continuation lines
                 ' leave this slot blank.
-                sb.Append(CInt((.GoodsValue + .VATValue) * 100).ToString.PadLeft(20, "0")) 'BFNO varchar(35)
+                sb.Append(CInt((.GoodsValue + .VATValue) * 100).ToString("00000000000000000000;-0000000000000000000")) 'BFNO varchar(35)
                 sb.Append(Space(25)) 'UDEFSTR1 varchar(25)
                 sb.Append(Space(255)) 'UDEFSTR2 varchar(255)
                 sb.Append(Space(255)) 'UDEFSTR3 varchar(255)
