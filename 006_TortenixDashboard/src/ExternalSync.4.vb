@@ -38,12 +38,12 @@ Partial Public Class ExternalSync
             End If
             ' The 150-character cap covers the whole field, including the repeated account number,
             ' the "!" and the opening quote. The "£" is removed after the cut, so the field can
-            ' end up shorter than 150 and may lose its closing quote.
-            sb.Append(Mid(String.Format("{0}!""{1} {2} {3}""", AccountNumber, dtoInvoice.FootNotes, TextValueClean(dtoInvoiceLine.Narrative), PupilName), 1, 150).Replace("£", ""))
+            ' end up shorter than 150; the closing quote is added after the cut so it is always kept.
+            sb.Append(Mid(String.Format("{0}!""{1} {2} {3}", AccountNumber, dtoInvoice.FootNotes, TextValueClean(dtoInvoiceLine.Narrative), PupilName), 1, 149).Replace("£", "") & """")
         Else
             ' Other classifications get two empty values, so the quoted text ends in trailing
             ' spaces. Example: "Ref Lesson  " plus one more space.
-            sb.Append(Mid(String.Format("{0}!""{1} {2} {3} {4}""", AccountNumber, dtoInvoice.FootNotes, TextValueClean(dtoInvoiceLine.Narrative), "", ""), 1, 150).Replace("£", ""))
+            sb.Append(Mid(String.Format("{0}!""{1} {2} {3} {4}", AccountNumber, dtoInvoice.FootNotes, TextValueClean(dtoInvoiceLine.Narrative), "", ""), 1, 149).Replace("£", "") & """")
         End If
         sb.Append("!")
         sb.Append("1!")
@@ -410,9 +410,9 @@ Partial Public Class ExternalSync
             ' Only classification 3 uses the debtor's own first and last name. All other
             ' classifications use ContactName.
             If (dtoInvoice.dtoDebtor.Classification = 3) Then
-                sb.Append($"{dtoInvoice.dtoDebtor.FirstName} {dtoInvoice.dtoDebtor.LastName}")
+                sb.Append($"{dtoInvoice.dtoDebtor.FirstName} {dtoInvoice.dtoDebtor.LastName}".Replace(",", ""))
             Else
-                sb.Append(dtoInvoice.dtoDebtor.ContactName)
+                sb.Append(If(dtoInvoice.dtoDebtor.ContactName, "").Replace(",", ""))
             End If
         Catch ex As Exception
             Throw New Exception(String.Format("Invoice {0} Line {1} '{2}' Has Encountered an error - " & ex.Message, dtoInvoice.InvoiceNo, InvoiceLine.TransLineNo, TextValueClean(InvoiceLine.Narrative)))
@@ -568,8 +568,8 @@ Partial Public Class ExternalSync
 
     End Sub
     ''' <summary>
-    ''' Writes one CUSTOMER element. Any error here is dropped, so a debtor can be left with a
-    ''' partly written element.
+    ''' Writes one CUSTOMER element. Any error here is raised with the debtor's account number,
+    ''' so a partly written element does not pass unnoticed.
     ''' </summary>
     Private Sub SurreyWriteXMLContact(sw As StreamWriter, dtoDebtor As dtoDebtor)
 
@@ -590,7 +590,7 @@ Partial Public Class ExternalSync
                 sForename = String.Format("{0} {1} {2}", dtoDebtor.Title, dtoDebtor.FirstName, dtoDebtor.LastName).Replace("&", "and")
                 sSurname = (dtoDebtor.LastName).Replace("&", "and")
             Else
-                sForename = (dtoDebtor.ContactName).Replace("&", "and")
+                sForename = If(dtoDebtor.ContactName, "").Replace("&", "and")
                 sSurname = sForename
             End If
 
@@ -609,7 +609,7 @@ Partial Public Class ExternalSync
             Dim strCounty As String = ""
             ' Counties not in the dictionary give an empty REGION. The dictionary must be filled
             ' before this method runs.
-            If surreyRegionDict.ContainsKey(dtoDebtor.County) Then
+            If dtoDebtor.County IsNot Nothing AndAlso surreyRegionDict.ContainsKey(dtoDebtor.County) Then
                 strCounty = surreyRegionDict(dtoDebtor.County)
             End If
 
@@ -658,6 +658,7 @@ Partial Public Class ExternalSync
             sw.WriteLine("</CUSTOMER>")
 
         Catch ex As Exception
+            Throw New Exception(String.Format("An error has occurred while writing debtor {0} - {1}", dtoDebtor.AccountNo, ex.Message), ex)
         End Try
 
     End Sub
