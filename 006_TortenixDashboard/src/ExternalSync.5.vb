@@ -188,7 +188,7 @@ Partial Public Class ExternalSync
             lb.Append("M,")
             lb.Append(",")
             ' This is the invoice total, not a single line value.
-            lb.Append(dtoinvoice.TransValue.ToString("N2"))
+            lb.Append(dtoinvoice.TransValue.ToString("F2"))
             lb.Append(",")
             lb.Append(",")
             lb.Append(",")
@@ -264,14 +264,17 @@ Partial Public Class ExternalSync
         Dim InvoiceLineBuilder As New System.Text.StringBuilder
         For Each line In dtoInvoice.dtoInvoiceLineList
             Try
+                If InvoiceLineBuilder.Length > 0 Then
+                    InvoiceLineBuilder.AppendLine("")
+                End If
                 ' Immediate-family debtors are written as title, first and last name. Every
                 ' other classification uses the contact name.
                 Select Case dtoInvoice.dtoDebtor.Classification
                     Case dtoDebtor.eClassificationType.Immediate_Family 'ImmediateFamily
-                        InvoiceLineBuilder.AppendLine(dtoInvoice.dtoDebtor.Title & " " & dtoInvoice.dtoDebtor.FirstName & " " & dtoInvoice.dtoDebtor.LastName + ",")
+                        InvoiceLineBuilder.Append(dtoInvoice.dtoDebtor.Title & " " & dtoInvoice.dtoDebtor.FirstName & " " & dtoInvoice.dtoDebtor.LastName + ",")
                     Case Else
                         'means is not ether immediate family nor parent contact
-                        InvoiceLineBuilder.AppendLine(dtoInvoice.dtoDebtor.ContactName + ",")
+                        InvoiceLineBuilder.Append(dtoInvoice.dtoDebtor.ContactName + ",")
                 End Select
 
                 ' Commas are removed from address fields so they cannot split into extra
@@ -683,7 +686,7 @@ Partial Public Class ExternalSync
                 roInvoiceBuilder.Append(Replace(dtoinvoice.dtoDebtor.PostCode, ",", "") + ",")                   'Postcode
                 roInvoiceBuilder.Append("INVOICE FOR INFORMATION ONLY Monthly payment to Melrozo Music School for Instrumental Tuition,")                 'Lesson Code
                 roInvoiceBuilder.Append(Replace(Fat.PupilFirstName, ",", "") + ",")                 'Pupil Name
-                roInvoiceBuilder.Append(Fat.GoodsValue.ToString("N2") + ",")                 'Invoice Line Amount Ex VAT 
+                roInvoiceBuilder.Append(Fat.GoodsValue.ToString("F2") + ",")                 'Invoice Line Amount Ex VAT 
                 ' VAT is marked Yes only when the pupil's summed VAT is positive, so zero or
                 ' negative VAT is written as No.
                 If Fat.VATValue > 0 Then
@@ -694,7 +697,7 @@ Partial Public Class ExternalSync
                 ' The invoice value is goods plus VAT for that pupil, e.g. 50.00 + 10.00 gives
                 ' 60.00.
                 Dim InvoiceValue As Decimal = Fat.GoodsValue + Fat.VATValue
-                roInvoiceBuilder.Append(InvoiceValue.ToString("N2") + ",")                 'Invoice Value 
+                roInvoiceBuilder.Append(InvoiceValue.ToString("F2") + ",")                 'Invoice Value 
                 roInvoiceBuilder.Append(dtoinvoice.dtoDebtor.Email)                 'Email Address
                 sw.WriteLine(roInvoiceBuilder.ToString)
             End If
