@@ -332,14 +332,14 @@ Partial Public Class ExternalSync
             sbLine.Append("D1,")
             sbLine.Append(dtoInvoice.dtoDebtor.AccountNo & ",") 'Ref
             sbLine.Append(",")
-            sbLine.Append(dtoInvoice.InvoiceHeading & ",")
+            sbLine.Append(CsvField(dtoInvoice.InvoiceHeading) & ",")
             sbLine.Append("400552,")
             sbLine.Append("1,") 'Qty
             ' The value written is gross, meaning goods plus VAT, e.g. 10.00 + 2.00 gives 12.00.
             Dim dc As Decimal = InvoiceLine.GoodsValue + InvoiceLine.VATValue
-            sbLine.Append(dc.ToString("N2") & ",") 'Value
+            sbLine.Append(dc.ToString("0.00") & ",") 'Value
             sbLine.Append("EP0796,") 'costcode
-            sbLine.Append(InvoiceLine.Narrative)
+            sbLine.Append(CsvField(InvoiceLine.Narrative))
             sw.WriteLine(sbLine.ToString)
         Next
     End Sub
@@ -351,21 +351,30 @@ Partial Public Class ExternalSync
         stbDebtor.Append(",") ' Payment
         stbDebtor.Append(",") ' currency
         stbDebtor.Append(",") ' sort
-        stbDebtor.Append(dtoDebtor.Title & " " & dtoDebtor.FirstName & " " & dtoDebtor.LastName & ",") ' name
+        stbDebtor.Append(CsvField(dtoDebtor.Title & " " & dtoDebtor.FirstName & " " & dtoDebtor.LastName) & ",") ' name
         stbDebtor.Append(",") ' title
         ' FirstName must hold at least one character, because Substring(0, 1) throws on an empty
         ' string.
-        stbDebtor.Append(dtoDebtor.FirstName.Substring(0, 1) & " " & dtoDebtor.LastName & ",")
+        stbDebtor.Append(CsvField(dtoDebtor.FirstName.Substring(0, 1) & " " & dtoDebtor.LastName) & ",")
         stbDebtor.Append(",") ' System
-        stbDebtor.Append(dtoDebtor.AddressLine1 & ",") ' street
-        stbDebtor.Append(dtoDebtor.AddressLine2 & ",") ' street2
-        stbDebtor.Append(dtoDebtor.Town & ",") 'Street 3
-        stbDebtor.Append(dtoDebtor.County & ",") 'street4
-        stbDebtor.Append(dtoDebtor.PostCode & ",") 'Postcode
+        stbDebtor.Append(CsvField(dtoDebtor.AddressLine1) & ",") ' street
+        stbDebtor.Append(CsvField(dtoDebtor.AddressLine2) & ",") ' street2
+        stbDebtor.Append(CsvField(dtoDebtor.Town) & ",") 'Street 3
+        stbDebtor.Append(CsvField(dtoDebtor.County) & ",") 'street4
+        stbDebtor.Append(CsvField(dtoDebtor.PostCode) & ",") 'Postcode
         stbDebtor.Append("GB,") 'Country
         stbDebtor.Append("EN") 'Language
         sw.WriteLine(stbDebtor.ToString) 'Write a debtor line
     End Sub
+
+    ' Quotes a comma-separated field when it holds a comma, quote or line break
+    Private Function CsvField(ByVal value As String) As String
+        If value Is Nothing Then Return ""
+        If value.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) > -1 Then
+            Return """" & value.Replace("""", """""") & """"
+        End If
+        Return value
+    End Function
 #End Region
 #Region "Oxford XML Integration"
 
