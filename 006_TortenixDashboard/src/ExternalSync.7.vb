@@ -332,7 +332,7 @@ Partial Public Class ExternalSync
 						' characters. Otherwise the current text is pushed as its own detail and a
 						' new one starts.
 						If Level2defaultvalue.Length + PupilDurationDsc.Length + 2 <= 72 Then
-							Level2defaultvalue &= ", " & PupilDurationDsc
+							Level2defaultvalue &= If(Level2defaultvalue <> "", ", ", "") & PupilDurationDsc
 						Else
 							TextDetails.Add(Level2defaultvalue)
 							Level2defaultvalue = PupilDurationDsc
@@ -353,7 +353,7 @@ Partial Public Class ExternalSync
 
 					If TeacherName <> "" Then
 						If Level2defaultvalue.Length + TeacherName.Length + 2 <= 72 Then
-							Level2defaultvalue &= ", " & TeacherName
+							Level2defaultvalue &= If(Level2defaultvalue <> "", ", ", "") & TeacherName
 						Else
 							TextDetails.Add(Level2defaultvalue)
 							Level2defaultvalue = TeacherName
