@@ -379,8 +379,8 @@ Partial Public Class ExternalSync
                     ' The ninth column stays text even when numeric, so values like leading zeros
                     ' are kept.
                     If j <> 8 Then
-                        ' CInt rounds decimals and throws outside the Integer range.
-                        Dim newValue As Integer = CInt(entry)
+                        ' CDec keeps decimal places and long digit strings.
+                        Dim newValue As Decimal = CDec(entry)
                         sheet.Rows(i).Cells(j).Value = newValue
                     Else
                         sheet.Rows(i).Cells(j).Value = entry
