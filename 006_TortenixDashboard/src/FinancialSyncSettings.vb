@@ -79,11 +79,12 @@ Public Class FinancialSyncSettings
         Try
             Using memStrm As New MemoryStream
                 ' Overwrites any existing file, written as UTF-16.
-                Dim myStreamWriter As New StreamWriter(myConfig, False, System.Text.Encoding.Unicode)
-                Dim myXMLSerializer As New XmlSerializer(GetType(FinancialSyncSettings))
-                myXMLSerializer.Serialize(myStreamWriter, Me)
-                myStreamWriter.Flush()
-                myStreamWriter.Close()
+                Using myStreamWriter As New StreamWriter(myConfig, False, System.Text.Encoding.Unicode)
+                    Dim myXMLSerializer As New XmlSerializer(GetType(FinancialSyncSettings))
+                    myXMLSerializer.Serialize(myStreamWriter, Me)
+                    myStreamWriter.Flush()
+                    myStreamWriter.Close()
+                End Using
             End Using
 
         Catch ex As System.Exception
