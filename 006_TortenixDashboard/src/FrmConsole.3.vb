@@ -30,6 +30,7 @@ Partial Friend Class frmConsole
         If CheckForLoginOK() = False Then
             ForceClose = True
             Me.Close()
+            Exit Sub
         End If
         LastActivityDateStamp = Now
         TortenixDashboardWelcome.PauseAdvert()
@@ -47,36 +48,44 @@ Partial Friend Class frmConsole
             If InStr(1, e.Tool.Key.ToLower, ".rptx") Then
                 Dim tag As String = e.Tool.SharedProps.Tag
                 Try
-                    ' Any exception, including one thrown by the definition itself, is reported as
-                    ' the add-in not being installed.
+                    ' A missing assembly is reported as the add-in not being installed; any other
+                    ' exception is shown with its own message.
                     Dim frm As New Insight.frmAnalysis
                     frm.DisplayReportDefinition(tag)
-                Catch ex As Exception
+                Catch ex As IO.FileNotFoundException
                     CoreFunctions.ShowErrorMessage("TortenixInsight is not Installed on this PC", "Run tortenix.Insight")
+                Catch ex As Exception
+                    CoreFunctions.ShowErrorMessage(ex.Message, "Display Report Definition")
                 End Try
             ElseIf InStr(1, e.Tool.Key.ToLower, ".ltrx") Then
                 Dim tag As String = e.Tool.SharedProps.Tag
                 Try
                     Dim frm As New Insight.frmAnalysis
                     frm.DisplayReportDefinition(tag)
-                Catch ex As Exception
+                Catch ex As IO.FileNotFoundException
                     CoreFunctions.ShowErrorMessage("TortenixInsight is not Installed on this PC", "Run tortenix.Insight")
+                Catch ex As Exception
+                    CoreFunctions.ShowErrorMessage(ex.Message, "Display Report Definition")
                 End Try
             ElseIf InStr(1, e.Tool.Key.ToLower, ".lblx") Then
                 Dim tag As String = e.Tool.SharedProps.Tag
                 Try
                     Dim frm As New Insight.frmAnalysis
                     frm.DisplayLabelDefinition(tag)
-                Catch ex As Exception
+                Catch ex As IO.FileNotFoundException
                     CoreFunctions.ShowErrorMessage("TortenixInsight is not Installed on this PC", "Run tortenix.Insight")
+                Catch ex As Exception
+                    CoreFunctions.ShowErrorMessage(ex.Message, "Display Label Definition")
                 End Try
             ElseIf InStr(1, e.Tool.Key.ToLower, ".defx") Then
                 Dim tag As String = e.Tool.SharedProps.Tag
                 Try
                     Dim frm As New Insight.frmAnalysis
                     frm.DisplayQueryDefinition(tag)
-                Catch ex As Exception
+                Catch ex As IO.FileNotFoundException
                     CoreFunctions.ShowErrorMessage("TortenixInsight is not Installed on this PC", "Run tortenix.Insight")
+                Catch ex As Exception
+                    CoreFunctions.ShowErrorMessage(ex.Message, "Display Query Definition")
                 End Try
             Else
                 ' Exact key match; any key not listed here is treated as a function key and
@@ -176,6 +185,9 @@ Partial Friend Class frmConsole
         tlpActiveBar.Visible = False
         tlpActiveBar.SuspendLayout()
 
+        For Each oldControl As Control In tlpActiveBar.Controls.Cast(Of Control)().ToList()
+            oldControl.Dispose()
+        Next
         tlpActiveBar.Controls.Clear()
         tlpActiveBar.RowCount = ActivePanelItemList.Count
         Dim rowNum As Integer = 0
