@@ -136,6 +136,7 @@ Public Class Governor1
         ' reach the service.
         Client.UpdateGovComps(ConnectionKey, UpdateContext, listGovComp, listGovPosComp)
         listGovComp.AcceptAllChanges()
+        listGovPosComp.AcceptAllChanges()
 
     End Sub
 
