@@ -135,14 +135,14 @@ Public Class Group
             End If
         Next
 
-        ' Each pair is tried both ways, and only the earlier-starting membership's finish date
-        ' is checked. Finishing 1 Dec with the other starting 1 Dec passes, because the test
-        ' is strictly greater; two memberships with the same start date are never flagged.
+        ' Each pair is tried both ways, and only the finish date of the membership starting no
+        ' later is checked. Finishing 1 Dec with the other starting 1 Dec passes, because the test
+        ' is strictly greater; two memberships with the same start date are each checked.
         For Each _tblGroupMember In tblGroup.tblGroupMembers
             For Each _tblGroupMemberTest In tblGroup.tblGroupMembers
-                If _tblGroupMember.PupilId = _tblGroupMemberTest.PupilId Then
+                If _tblGroupMember.PupilId = _tblGroupMemberTest.PupilId AndAlso _tblGroupMember.ChangeTracker.State <> ObjectState.Deleted AndAlso _tblGroupMemberTest.ChangeTracker.State <> ObjectState.Deleted Then
                     If _tblGroupMember.GroupMemberID <> _tblGroupMemberTest.GroupMemberID Then
-                        If _tblGroupMember.StartDate < _tblGroupMemberTest.StartDate Then
+                        If _tblGroupMember.StartDate <= _tblGroupMemberTest.StartDate Then
                             If _tblGroupMember.FinishDate Is Nothing = False AndAlso _tblGroupMember.FinishDate > _tblGroupMemberTest.StartDate OrElse _tblGroupMember.FinishDate Is Nothing = True Then
                                 Return _tblGroupMember.PupilFirstName & " " & _tblGroupMember.PupilLastName & " has two group memberships with overlapping dates"
                             End If
@@ -421,7 +421,7 @@ Public Class Group
 
     Public Function GroupLookup(ByVal IncludeArchive As Boolean) As List(Of dtoGroupLookup)
 
-        Dim DataObject As New DataObjectLookupBase(Of dtoGroupLookup)
+        Dim DataObject As DataObjectLookupBase(Of dtoGroupLookup) = Nothing
         Dim LookupBase As New LookupBase(Of dtoGroupLookup)(ConnectionKey)
 
         ''Get Lookup from cache
