@@ -129,6 +129,7 @@ Friend MustInherit Class HeaderLineBaseSolvifen
         Catch ex As Exception
             Debug.WriteLine(ex.Message)
             Stop
+            Throw
         End Try
 
     End Sub
