@@ -25,7 +25,7 @@ Public Class Faculty
 
     Public Function ValidateFaculty(ByVal tblFaculty As DataObject.Models.tblFaculty) As String
         'manual validations can be added here
-        If tblFaculty.FacultyDsc.Trim() = "" Then
+        If tblFaculty.FacultyDsc Is Nothing OrElse tblFaculty.FacultyDsc.Trim() = "" Then
             Return "Please enter the Faculty description"
         End If
 
