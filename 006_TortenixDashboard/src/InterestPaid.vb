@@ -19,6 +19,9 @@ Public Class InterestPaid
     Public Function GetInterestPaid(ByVal InterestPaid As Guid) As DataObject.Models.tblInterestPaid
 
         Dim dto As DataObject.Models.tblInterestPaid = Client.GetInterestPaid(ConnectionKey, InterestPaid)
+        If dto IsNot Nothing Then
+            dto.StartTracking()
+        End If
 
         Return dto
     End Function
