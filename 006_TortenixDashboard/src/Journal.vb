@@ -19,9 +19,10 @@ Public Class Journal
     Public Function GetJournal(ByVal TransId As Guid) As DataObject.Models.tblJournal
 
         Dim dto As New DataObject.Models.tblJournal
-        ' The object returned by the service replaces the new instance and is returned without
-        ' tracking being started here.
+        ' The object returned by the service replaces the new instance and has
+        ' tracking started here before it is returned.
         dto = Client.GetJournal(ConnectionKey, TransId)
+        If dto IsNot Nothing Then dto.StartTracking()
         Return dto
 
     End Function
