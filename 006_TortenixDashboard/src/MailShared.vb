@@ -35,6 +35,7 @@ Public Class MailShared
             Message.CC.Add(MailCopyTo)
         End If
 
+        Dim Resources As New List(Of LinkedResource)
         Try
 
             If HTMLText <> "" Then
@@ -44,7 +45,6 @@ Public Class MailShared
 
                 MailBody = HTMLText
 
-                Dim Resources As New List(Of LinkedResource)
                 Dim x As Integer = -1
                 Do
                     ' InStr is 1-based. Starting at -1 makes the first search begin at 1, and x+2
@@ -56,7 +56,7 @@ Public Class MailShared
                         ' y=0, Mid gets a negative length and throws, which returns Nothing.
                         Dim y As Integer = InStr(x + 5, MailBody, Chr(34))
                         Dim ResourceFile As String = Mid(MailBody, x + 5, y - (x + 5))
-                        If ResourceFile.IndexOf("http:") < 0 And ResourceFile.IndexOf("www.") < 0 Then
+                        If ResourceFile.IndexOf("http:") < 0 And ResourceFile.IndexOf("https:") < 0 And ResourceFile.IndexOf("www.") < 0 Then
 
                             ResourceCount = ResourceCount + 1
                             ' The cid number must equal the ContentId set below.
@@ -88,6 +88,9 @@ Public Class MailShared
 
         Catch CreateError As Exception
             ResultMessage = "Invalid HTML Formatted file - " + CreateError.Message
+            For Each CreatedResource As LinkedResource In Resources
+                CreatedResource.Dispose()
+            Next
             Message.Dispose()
             Return Nothing
         End Try
