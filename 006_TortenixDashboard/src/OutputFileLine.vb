@@ -27,14 +27,14 @@ Friend Class OutputFileLine
     Friend WriteOnly Property FormatCurrency As String
         Set(value As String)
             mFormatCurrencyRaw = value.Trim
-            mFormatCurrency = mFormatCurrencyRaw
+            mFormatCurrency = "{0:" & mFormatCurrencyRaw & "}"
         End Set
     End Property
 
     Friend WriteOnly Property FormatDateTime As String
         Set(value As String)
             mFormatDateTimeRaw = value.Trim
-            mFormatDateTime = mFormatDateTimeRaw
+            mFormatDateTime = "{0:" & mFormatDateTimeRaw & "}"
         End Set
     End Property
 
