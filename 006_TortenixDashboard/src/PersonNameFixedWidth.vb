@@ -87,7 +87,7 @@ Friend Class PersonNameFixedWidth
                             If name.Length > width Then
                                 name = String.Format("{0}{1}", fi, mLastName)
                                 If name.Length > width Then
-                                    Return mLastName.Substring(0, width)
+                                    Return mLastName
                                 Else
                                     Return name
                                 End If
