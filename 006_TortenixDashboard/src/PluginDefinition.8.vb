@@ -43,6 +43,7 @@ Partial Public Class PluginDefinition
             If p Then
                 textstart = p
                 textend = InStr(textstart, s, "}", CompareMethod.Binary)
+                If textend = 0 Then Exit Do
                 ' Keeps both braces, which ReplaceFunctionNameText expects.
                 text = Mid(s, textstart, textend - textstart + 1)
                 s = Mid(s, 1, textstart - 1) & ReplaceFunctionNameText(text) & Mid(s, textend + 1)
