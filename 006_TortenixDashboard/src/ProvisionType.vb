@@ -81,9 +81,9 @@ Public Class ProvisionType : Inherits DashboardWCFClientBase(Of IProvisionType)
             With newPeriod
                 .PeriodNo = 1
                 .PeriodYear = MyYear
-                .ProvisionPeriodDsc = "Period " & (MyYear - Now.Year) + 1
+                .ProvisionPeriodDsc = "Period " & (MyYear - Year) + 1
                 .FromDate = New Date(MyYear, PStart, 1)
-                .ToDate = New Date(MyYear + 1, PEnd, Date.DaysInMonth(MyYear + 1, PEnd))
+                .ToDate = .FromDate.AddYears(1).AddDays(-1)
             End With
             tblProvisionType.tblProvisionPeriods.Add(newPeriod)
         Next
@@ -156,7 +156,7 @@ Public Class ProvisionType : Inherits DashboardWCFClientBase(Of IProvisionType)
                     ' AcademicYear.
                     Period = tblProvisionType.tblProvisionPeriods.Item(tblProvisionType.tblProvisionPeriods.Count - 1)
                     MonthStart = Period.ToDate.AddDays(1)
-                    MonthEnd = MonthStart.AddMonths(1)
+                    MonthEnd = MonthStart.AddMonths(1).AddDays(-1)
                     PeriodNumber = tblProvisionType.tblProvisionPeriods.Where(Function(o) o.PeriodYear = AcademicYear).Count + 1
                 Else                                                            'add to the academic year starting on given start date (StartMonth) 
                     MonthStart = New Date(AcademicYear, AcademicYearStartMonth, 1)
