@@ -126,7 +126,7 @@ Public Class Report
                             SQLCmd.Append("'")
                         Case System.Data.DbType.Date, System.Data.DbType.DateTime
                             SQLCmd.Append("'")
-                            SQLCmd.Append(Format(Prm.Value, "dd-MMM-yy hh:mm"))
+                            SQLCmd.Append(Format(Prm.Value, "dd-MMM-yy HH:mm"))
                             SQLCmd.Append("'")
                         Case Else
                             SQLCmd.Append(Prm.Value)
