@@ -24,9 +24,9 @@ Public Class ResourceMobileDatabaseInitialise
 
             'Create Database
             Dim strConnection As String = String.Format("Data Source={0}", dbPath)
-            Dim dbEngine As Microsoft.SqlServerCe.Client.SqlCeEngine
-            dbEngine = New Microsoft.SqlServerCe.Client.SqlCeEngine(strConnection)
-            dbEngine.CreateDatabase()
+            Using dbEngine As New Microsoft.SqlServerCe.Client.SqlCeEngine(strConnection)
+                dbEngine.CreateDatabase()
+            End Using
 
             'Create Schema 
             Dim dbCreationScript As String = My.Resources.CreateMobileResourceDatabaseScript
@@ -359,13 +359,13 @@ Public Class ResourceMobileDatabaseInitialise
                         UpdateRecordFromSyncObject(obj, scrollRecord)
 
                         rs.Insert(scrollRecord)
-                        itemCount += 1
 
                     Catch ex As Exception
                         ' The message carries the table's status prefix and item position so a
                         ' failing row can be found in the source list.
                         occuredErrors.Add(String.Format("Error while {0} for item {1} - {2}", StatusPrefix, itemCount, ex.Message))
                     End Try
+                    itemCount += 1
 
                 Next
 
