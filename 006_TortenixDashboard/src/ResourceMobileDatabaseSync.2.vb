@@ -564,16 +564,16 @@ Partial Public Class ResourceMobileDatabaseSync
                     ret.DateLastStockTake = IIf(IsDBNull(rdr.Item("DateLastStockTake")), Nothing, rdr.Item("DateLastStockTake"))
                     ret.DateLastTested = IIf(IsDBNull(rdr.Item("DateLastTested")), Nothing, rdr.Item("DateLastTested"))
                     ret.DisposedOfDate = IIf(IsDBNull(rdr.Item("DisposedOfDate")), Nothing, rdr.Item("DisposedOfDate"))
-                    ' Text columns here are converted with CStr with no null check, unlike the
-                    ' dates above.
-                    ret.DisposedOfReason = CStr(rdr.Item("DisposedOfReason"))
-                    ret.RefID = CStr(rdr.Item("RefID"))
+                    ' Nullable text columns become Nothing when null, and ResourceStatus is
+                    ' converted with CStr with no null check.
+                    ret.DisposedOfReason = If(IsDBNull(rdr.Item("DisposedOfReason")), Nothing, CStr(rdr.Item("DisposedOfReason")))
+                    ret.RefID = If(IsDBNull(rdr.Item("RefID")), Nothing, CStr(rdr.Item("RefID")))
                     ' The location and type keys are assigned from the reader without conversion.
                     ret.ResourceLocation = rdr("ResourceLocation")
                     ret.ResourceStatus = CStr(rdr.Item("ResourceStatus"))
                     ret.ResourceType = rdr("ResourceType")
-                    ret.SerialNo = CStr(rdr.Item("SerialNo"))
-                    ret.Notes = CStr(rdr.Item("Notes"))
+                    ret.SerialNo = If(IsDBNull(rdr.Item("SerialNo")), Nothing, CStr(rdr.Item("SerialNo")))
+                    ret.Notes = If(IsDBNull(rdr.Item("Notes")), Nothing, CStr(rdr.Item("Notes")))
                 End If
             End Using
         End Using
