@@ -52,8 +52,7 @@ Partial Public Class ResourceMobileDatabaseSync
     End Function
 
     ''' <summary>
-    ''' Any exception is swallowed and Nothing returned, so callers cannot tell a failed read from a
-    ''' missing row.
+    ''' Any exception is passed on to the caller; Nothing is returned only when no row matches.
     ''' </summary>
     Private Function GetCEResourceHireLoanAssignment(cnn As Microsoft.SqlServerCe.Client.SqlCeConnection, ResourceHireLoanAssignment As System.Guid) As Tortenix.DataObject.dtoResourceSyncResourceHireLoanAssignment
         Try
@@ -78,7 +77,7 @@ Partial Public Class ResourceMobileDatabaseSync
             End Using
             Return ret
         Catch ex As System.Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -170,8 +169,10 @@ Partial Public Class ResourceMobileDatabaseSync
     Private Sub UpdateCESyncQueue(cnn As Microsoft.SqlServerCe.Client.SqlCeConnection, SyncQueue As Integer)
         Dim cmdMain As Microsoft.SqlServerCe.Client.SqlCeCommand = Nothing
         cmdMain = New Microsoft.SqlServerCe.Client.SqlCeCommand("update tblSyncQueue set SyncDate=getDate() where SyncQueue=@SyncQueue", cnn)
-        cmdMain.Parameters.AddWithValue("@SyncQueue", SyncQueue)
-        cmdMain.ExecuteNonQuery()
+        Using cmdMain
+            cmdMain.Parameters.AddWithValue("@SyncQueue", SyncQueue)
+            cmdMain.ExecuteNonQuery()
+        End Using
     End Sub
 
     ''' <summary>
