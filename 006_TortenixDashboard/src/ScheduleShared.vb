@@ -588,8 +588,8 @@ Public Class ScheduleShared
                         .DiaryVenueId = tblDiaryVenue.DiaryVenueId
                         .TeacherContractLineDetail = tblTeacherContractLineDetail.TeacherContractLineDetail
                         .ContactId = tblTeacherContractLineDetail.TeacherId
-                        .OrgStartDateTime = tblDiaryVenue.StartDateTime
-                        .StartDateTime = tblDiaryVenue.StartDateTime
+                        .OrgStartDateTime = tblDiaryVenue.OrgStartDateTime.AddMinutes(tblTeacherContractLineDetail.Offset)
+                        .StartDateTime = tblDiaryVenue.StartDateTime.AddMinutes(tblTeacherContractLineDetail.Offset)
                         .OrgDuration = tblTeacherContractLineDetail.TeacherDuration
                         .Duration = tblTeacherContractLineDetail.TeacherDuration
                         .BreakTime = tblTeacherContractLineDetail.BreakTime
