@@ -86,7 +86,7 @@ Public Class Subscription : Inherits DashboardWCFClientBase(Of IDataAccess.ISubs
         ' rows with equal start dates are not reported here.
         For Each tblSubscriptionMember1 As tblSubscriptionMember In tblSubscription.tblSubscriptionMembers
             For Each tblSubscriptionMember2 As tblSubscriptionMember In tblSubscription.tblSubscriptionMembers
-                If tblSubscriptionMember2.ChangeTracker.State <> ObjectState.Deleted AndAlso tblSubscriptionMember1.PupilID = tblSubscriptionMember2.PupilID AndAlso tblSubscriptionMember1.SubscriptionMemberId <> tblSubscriptionMember2.SubscriptionMemberId Then
+                If tblSubscriptionMember1.ChangeTracker.State <> ObjectState.Deleted AndAlso tblSubscriptionMember2.ChangeTracker.State <> ObjectState.Deleted AndAlso tblSubscriptionMember1.PupilID = tblSubscriptionMember2.PupilID AndAlso tblSubscriptionMember1.SubscriptionMemberId <> tblSubscriptionMember2.SubscriptionMemberId Then
                     If tblSubscriptionMember1.StartDate < tblSubscriptionMember2.StartDate Then
                         If (Not tblSubscriptionMember1.FinishDate.HasValue OrElse tblSubscriptionMember1.FinishDate > tblSubscriptionMember2.StartDate) Then
                             Return "One or More Pupils have two subscriptions with overlapping dates: " & tblSubscriptionMember1.PupilName
@@ -190,7 +190,7 @@ Public Class Subscription : Inherits DashboardWCFClientBase(Of IDataAccess.ISubs
         If tblSubscriptions.Count > 0 Then
             dSetStatusText.DynamicInvoke("Processing Subscription Data...")
             dSetProgressMaximum.DynamicInvoke(tblSubscriptions.SelectMany(Function(o) o.tblSubscriptionMembers).Count)
-            dUpdateProgress.DynamicInvoke(tblSubscriptions.Count)
+            dUpdateProgress.DynamicInvoke(Count)
 
             For Each tblSubscription As tblSubscription In tblSubscriptions
                 For Each tblSubscriptionMember In tblSubscription.tblSubscriptionMembers
@@ -461,11 +461,13 @@ Public Class Subscription : Inherits DashboardWCFClientBase(Of IDataAccess.ISubs
                 tblVATCode = tmpVATCode.GetVATCode(tblSubscriptionApplication.VATCode)
             End Using
             With tblDLInvoiceLine
-                ' The charge line carries GoodsValue only when
-                ' IncRemissionLinesOnParentInvoice is set. The same flag governs every
-                ' discount, remission and fee line below.
+                ' The charge line carries the full Charge when
+                ' IncRemissionLinesOnParentInvoice is set, otherwise the net GoodsValue. The
+                ' same flag governs every discount, remission and fee line below.
                 If IncludeInvParent Then
                     .GoodsValue = tblSubscriptionApplication.Charge
+                Else
+                    .GoodsValue = tblSubscriptionApplication.GoodsValue
                 End If
                 .VATValue = tblSubscriptionApplication.VATValue
                 .Narrative = ""
@@ -495,7 +497,7 @@ Public Class Subscription : Inherits DashboardWCFClientBase(Of IDataAccess.ISubs
                     With tblDLInvoiceLine1
                         .GoodsValue = 0 - tblSubscriptionApplication.MultiMemberDiscount
                         .Narrative = "  Less Multiple Subscription Discount"
-                        .VATValue = tblSubscriptionApplication.VATValue
+                        .VATValue = 0
                         .VATCode = tblVATCode.VATCode
                         .VATRate = tblVATCode.VATRate
                         .LedgerCodeID = tblSubscriptionApplication.LedgerCodeID
@@ -521,7 +523,7 @@ Public Class Subscription : Inherits DashboardWCFClientBase(Of IDataAccess.ISubs
                         .SourceType = ProcessedType
                         .Funding = tblSubscriptionApplication.FundingID
                         .Department = tblSubscriptionApplication.Department
-                        .VATValue = tblSubscriptionApplication.VATValue
+                        .VATValue = 0
                         .VATCode = tblVATCode.VATCode
                         .VATRate = tblVATCode.VATRate
                         .LedgerCodeID = tblSubscriptionApplication.LedgerCodeID
@@ -549,7 +551,7 @@ Public Class Subscription : Inherits DashboardWCFClientBase(Of IDataAccess.ISubs
                         .SourceType = ProcessedType
                         .Funding = tblSubscriptionApplication.FundingID
                         .Department = tblSubscriptionApplication.Department
-                        .VATValue = tblSubscriptionApplication.VATValue
+                        .VATValue = 0
                         .VATCode = tblVATCode.VATCode
                         .VATRate = tblVATCode.VATRate
                         .LedgerCodeID = tblSubscriptionApplication.LedgerCodeID
@@ -575,7 +577,7 @@ Public Class Subscription : Inherits DashboardWCFClientBase(Of IDataAccess.ISubs
                         .SourceType = ProcessedType
                         .Funding = tblSubscriptionApplication.FundingID
                         .Department = tblSubscriptionApplication.Department
-                        .VATValue = tblSubscriptionApplication.VATValue
+                        .VATValue = 0
                         .VATCode = tblVATCode.VATCode
                         .VATRate = tblVATCode.VATRate
                         .LedgerCodeID = tblSubscriptionApplication.LedgerCodeID
@@ -599,7 +601,7 @@ Public Class Subscription : Inherits DashboardWCFClientBase(Of IDataAccess.ISubs
                         .SourceType = ProcessedType
                         .Funding = tblSubscriptionApplication.FundingID
                         .Department = tblSubscriptionApplication.Department
-                        .VATValue = tblSubscriptionApplication.VATValue
+                        .VATValue = 0
                         .VATCode = tblVATCode.VATCode
                         .VATRate = tblVATCode.VATRate
                         .LedgerCodeID = tblSubscriptionApplication.LedgerCodeID
@@ -631,7 +633,7 @@ Public Class Subscription : Inherits DashboardWCFClientBase(Of IDataAccess.ISubs
             Dim tblPayslip As New tblPayslip
             With tblPayslip
                 .TransDate = Now.Date
-                .Ref = "Subscription receipt from " & FirstName & LastName
+                .Ref = "Subscription receipt from " & FirstName & " " & LastName
                 .TransValue = TotalCost
             End With
             Dim InvoiceLineNo As Integer = 0
@@ -662,6 +664,7 @@ Public Class Subscription : Inherits DashboardWCFClientBase(Of IDataAccess.ISubs
                     End Using
 
                 End With
+                tblPayslip.tblPayslipLines.Add(tblPayslipLine)
             Else
                 Dim tblDLInvoice As New tblDLInvoice
                 Using tmpDLInvoice As New DLInvoice(Me.ConnectionKey)
@@ -692,6 +695,7 @@ Public Class Subscription : Inherits DashboardWCFClientBase(Of IDataAccess.ISubs
                             End Using
 
                         End With
+                        tblPayslip.tblPayslipLines.Add(tblPayslipLine)
                         Dim tblLedgerAllocation As New tblLedgerAllocation
                         With tblLedgerAllocation
                             .DebitTransType = catFinanceTransType.DLInvoice
