@@ -25,6 +25,9 @@ Public Class TaskResult
     Public Function GetTaskResult(ByVal TaskResult As Guid) As tblTaskResult
         Dim ReturnValue As tblTaskResult
         ReturnValue = Me.Client.GetTaskResult(Me.ConnectionKey, TaskResult)
+        If ReturnValue IsNot Nothing Then
+            ReturnValue.AcceptAllChanges()
+        End If
         Return ReturnValue
     End Function
 
