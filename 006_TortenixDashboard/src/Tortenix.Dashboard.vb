@@ -857,8 +857,8 @@ Public Class Debtor
                         csv.Append(Format(Date.Today, "yy"))
                         csv.Append(Format(Date.Today.DayOfYear, "000"))
                         csv.Append(Space(1))
-                        csv.Append(Format(Date.Today, "yy"))
-                        csv.Append(Format(Date.Today.DayOfYear + 21, "000"))
+                        csv.Append(Format(Date.Today.AddDays(21), "yy"))
+                        csv.Append(Format(Date.Today.AddDays(21).DayOfYear, "000"))
                         csv.Append(Space(1))
                         csv.Append("000000")
                         csv.Append(Space(20))
@@ -990,8 +990,8 @@ Public Class Debtor
                         csv.Append(Format(Date.Today, "yy"))
                         csv.Append(Format(Date.Today.DayOfYear, "000"))
                         csv.Append(Space(1))
-                        csv.Append(Format(Date.Today, "yy"))
-                        csv.Append(Format(Date.Today.DayOfYear + 21, "000"))
+                        csv.Append(Format(Date.Today.AddDays(21), "yy"))
+                        csv.Append(Format(Date.Today.AddDays(21).DayOfYear, "000"))
                         csv.Append(Space(1))
                         csv.Append("000000")
                         csv.Append(Space(20))
@@ -1053,7 +1053,7 @@ Public Class Debtor
                         End If
 
                         For Each SubItem In Item.ItemArray
-                            csv.Append(SubItem)
+                            csv.Append("""" & Convert.ToString(SubItem).Replace("""", """""") & """")
                             csv.Append(",")
                         Next
                         ' Drops the comma after the last value. Every 2013 row has eleven columns,
@@ -1121,17 +1121,16 @@ Public Class Debtor
         Dim sheet As Infragistics.Documents.Excel.Worksheet = wb.Worksheets.Add("Sheet1")
         Dim Lines As New List(Of String())
 
-        Dim Reader As StreamReader
-        Using fs As New IO.FileStream(FileName, IO.FileMode.Open)
-            Reader = New StreamReader(fs)
-            Do While Reader.Peek > -1
+        ' The whole file is parsed at once, so a quoted value holding a comma or a line break
+        ' stays one cell.
+        Using Parser As New Microsoft.VisualBasic.FileIO.TextFieldParser(FileName)
+            Parser.SetDelimiters(",")
+            Parser.HasFieldsEnclosedInQuotes = True
+            Parser.TrimWhiteSpace = False
+            Do While Not Parser.EndOfData
 
-                ' Read Each Line
-
-                Dim Line = Reader.ReadLine()
-
-                ' And spilt into a string array
-                Lines.Add(Line.Split(","))
+                ' Read each record into a string array
+                Lines.Add(Parser.ReadFields())
 
             Loop
 
@@ -1151,9 +1150,8 @@ Public Class Debtor
 
         Next
 
-        ' TrimEnd removes only trailing characters that equal the third-from-last character of the
-        ' name, and the result then has ".xls" appended.
-        Dim newfilename As String = FileName.TrimEnd(FileName(FileName.Length - 3)) & ".xls"
+        ' The extension of the name is replaced with ".xls".
+        Dim newfilename As String = IO.Path.ChangeExtension(FileName, ".xls")
         'Save the file
         wb.Save(newfilename, Nothing)
         ' The CSV is deleted only after the workbook has been saved, so a failed save leaves the
