@@ -28,7 +28,8 @@ Partial Class TortenixAddress
         Dim Appearance7 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
         Me.txtAddress = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.btnAddress = New Infragistics.Win.Misc.UltraButton()
-        Me.ToolTip = New System.Windows.Forms.ToolTip()
+        Me.components = New System.ComponentModel.Container()
+        Me.ToolTip = New System.Windows.Forms.ToolTip(Me.components)
         Me.btnPostcodeLookup = New Infragistics.Win.Misc.UltraButton()
         CType(Me.txtAddress, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
