@@ -102,6 +102,7 @@ Public Class TortenixAddress
             .txtCountry.Text = m_Country
         End With
         AddressForm.ShowDialog()
+        AddressForm.Dispose()
     End Sub
 
     Private Sub txtAddress_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAddress.TextChanged
@@ -399,7 +400,9 @@ Public Class TortenixAddress
                             End If
                             AddressForm.cbxTown.Text = AddressForm.cbxAddressLine2.Text
                             AddressForm.cbxAddressLine2.Text = ""
-                            AddressForm.txtCountry.Text = curConfiguration.Country
+                            If AddressForm.txtCountry.Text = "" Then
+                                AddressForm.txtCountry.Text = curConfiguration.Country
+                            End If
                         Else
                             AddressForm.txtCounty.Text = AddressForm.cbxTown.Text
                             AddressForm.cbxTown.Text = AddressForm.cbxAddressLine2.Text
@@ -461,6 +464,7 @@ Public Class TortenixAddress
             ' Modified.
             AddressForm.AddressChanged = m_AddressChanged
             AddressForm.ShowDialog()
+            AddressForm.Dispose()
         End If
     End Sub
 
