@@ -80,7 +80,7 @@ Public Class TortenixCoachRoute
 
         If cbxCoachRoute.IsItemInList Then
             ComboLookup.LookupCoachRouteStop(cbxCoachRouteStop, cbxCoachRoute.Value, True)
-            cbxCoachRouteStop.SelectedRow = cbxCoachRouteStop.Rows(0)
+            If cbxCoachRouteStop.Rows.Count > 0 Then cbxCoachRouteStop.SelectedRow = cbxCoachRouteStop.Rows(0)
         End If
 
 
