@@ -178,7 +178,7 @@ Partial Class TortenixContactActivity
         UserID.Header.VisiblePosition = 7
         UserID.Hidden = True
         DateStamp.CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
-        DateStamp.Format = "dd-MMM-yy HH:mm tt"
+        DateStamp.Format = "dd-MMM-yy hh:mm tt"
         DateStamp.Header.Caption = "Date Stamp"
         DateStamp.Header.VisiblePosition = 2
         DateStamp.Width = 121
