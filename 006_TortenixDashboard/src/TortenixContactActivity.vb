@@ -34,6 +34,8 @@ Partial Public Class TortenixContactActivity
 
     Private m_tblContactActivityList As List(Of Tortenix.DataObject.Models.tblContactActivity)
     Private m_FunctionKey As String
+    ' IDs of entries whose attachments are being read on a pool thread. Used only on the UI thread.
+    Private m_LoadingAttachments As New System.Collections.Generic.HashSet(Of Guid)
 
     Public Event NoteAddedOrChanged()
 
@@ -181,10 +183,11 @@ Partial Public Class TortenixContactActivity
                 e.Cell.Value = f.txtNotes.Text
                 dgContactActivity.UpdateData()
             Catch ex As Exception
-
+                CoreFunctions.ShowErrorMessage(ex.Message, "Annotation")
+                Exit Sub
             End Try
 
-            ' Modified is set and the event raised even when the dialog step above throws.
+            ' Modified is set and the event raised only when the dialog step above succeeds.
             Modified = True
             RaiseEvent NoteAddedOrChanged()
             Exit Sub
@@ -272,7 +275,7 @@ Partial Public Class TortenixContactActivity
                 ' at Rows(0).
                 dgContactActivity.Rows(0).Activated = True
 
-                If e.Tool.SharedProps.Caption = "Collapse Detail" Then
+                If m_RibbonTab.Ribbon.ToolbarsManager.Tools.Item("ContactActivity_Expand").SharedProps.Caption = "Collapse Detail" Then
 
                     For row As Integer = 0 To dgContactActivity.Rows.Count - 1
                         dgContactActivity.Rows(row).PerformAutoSize()
@@ -703,15 +706,16 @@ Partial Public Class TortenixContactActivity
                 ' show the Subject instead.
                 If tblContactActivity.DateStamp < CDate("31-Jul-2014") Then
                     If RtfPos <> 0 Then
-                        ' Mid starts at character 10, skipping the first 9 characters, and takes
-                        ' up to the marker position as a length. For example, RtfPos = 40 returns
-                        ' up to 40 characters starting at the 10th.
-                        Intro = Mid(SourceText, 10, RtfPos)
+                        ' Mid starts at character 10, skipping the first 9 characters, and stops
+                        ' before the marker. For example, RtfPos = 40 returns characters 10 to 39.
+                        Intro = Mid(SourceText, 10, Math.Max(0, RtfPos - 10))
 
                     ElseIf HtmlPos <> 0 Then
-                        Intro = Mid(SourceText, 10, HtmlPos)
+                        Intro = Mid(SourceText, 10, Math.Max(0, HtmlPos - 10))
+                    ElseIf CrPos = 0 Then
+                        Intro = Mid(SourceText, 10)
                     Else
-                        Intro = Mid(SourceText, 10, CrPos)
+                        Intro = Mid(SourceText, 10, Math.Max(0, CrPos - 10))
                     End If
 
                 Else
@@ -725,7 +729,7 @@ Partial Public Class TortenixContactActivity
                         If CrPos = 0 Then
                             Intro = Mid(SourceText, 10)
                         Else
-                            Intro = Mid(SourceText, 10, CrPos)
+                            Intro = Mid(SourceText, 10, Math.Max(0, CrPos - 10))
                         End If
 
                     End If
@@ -963,6 +967,7 @@ Partial Public Class TortenixContactActivity
 
 
         Catch ex As Exception
+            CoreFunctions.ShowErrorMessage("The attachment could not be saved - " & ex.Message, "Save Attachment")
         Finally
             If Not s Is Nothing Then
                 s.Close()
@@ -980,7 +985,7 @@ Partial Public Class TortenixContactActivity
         ' An empty attachment collection is taken to mean not loaded yet. A placeholder item is
         ' shown and the collection is filled on a pool thread. An entry flagged with attachments
         ' whose load returns none will start a new load on every activation.
-        If tblContactActivity.tblContactActivityAttachments.Count = 0 Then
+        If m_LoadingAttachments.Contains(tblContactActivity.ContactActivityID) OrElse tblContactActivity.tblContactActivityAttachments.Count = 0 Then
 
             Dim itm As New Infragistics.Win.UltraWinListView.UltraListViewItem
 
@@ -991,7 +996,9 @@ Partial Public Class TortenixContactActivity
             itm.Tag = Nothing
             itm.Appearance.Image = My.Resources.Restore32
 
-            Threading.ThreadPool.QueueUserWorkItem(AddressOf ReadAttachments, tblContactActivity)
+            If m_LoadingAttachments.Add(tblContactActivity.ContactActivityID) Then
+                Threading.ThreadPool.QueueUserWorkItem(AddressOf ReadAttachments, tblContactActivity)
+            End If
 
         Else
             DisplayAttachments(tblContactActivity)
@@ -1004,9 +1011,12 @@ Partial Public Class TortenixContactActivity
 
     Private Sub ReadAttachments(ByVal tblContactActivity As tblContactActivity)
 
-        Using ca As New Tortenix.CoreV4.ContactActivity(Tortenix.CoreV4.Common.ConnectionKey)
-            ca.GetContactActivityAttachments(tblContactActivity)
-        End Using
+        Try
+            Using ca As New Tortenix.CoreV4.ContactActivity(Tortenix.CoreV4.Common.ConnectionKey)
+                ca.GetContactActivityAttachments(tblContactActivity)
+            End Using
+        Catch ex As Exception
+        End Try
 
         Dim o(0) As Object
 
@@ -1014,10 +1024,15 @@ Partial Public Class TortenixContactActivity
 
         ' GetContactActivityAttachments runs on a pool thread, but list view items must be touched
         ' on the UI thread. Invoke marshals the finished load back and blocks until it is handled.
-        Me.Invoke(New dAttachmentsReadComplete(AddressOf AttachmentsDisplayRequired), o)
+        Try
+            Me.Invoke(New dAttachmentsReadComplete(AddressOf AttachmentsDisplayRequired), o)
+        Catch ex As Exception
+        End Try
 
     End Sub
     Private Sub AttachmentsDisplayRequired(ByVal ContactActivityID As Guid)
+
+        m_LoadingAttachments.Remove(ContactActivityID)
 
         Try
             If Not SplitContainer.Panel2Collapsed Then
