@@ -151,7 +151,7 @@ Partial Class TortenixContactActivityTask
         UltraGridColumn3.Header.VisiblePosition = 6
         UltraGridColumn3.Hidden = True
         UltraGridColumn4.CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
-        UltraGridColumn4.Format = "dd-MMM-yy HH:mm tt"
+        UltraGridColumn4.Format = "dd-MMM-yy hh:mm tt"
         UltraGridColumn4.Header.Caption = "Date Stamp"
         UltraGridColumn4.Header.VisiblePosition = 1
         UltraGridColumn4.Width = 121
