@@ -136,9 +136,10 @@ Public Class TortenixContactActivityTask
                     e.Cell.Value = frmContactActivity.txtNotes.Text
                     dgContactActivity.UpdateData()
                 Catch ex As Exception
+                    CoreFunctions.ShowErrorMessage(ex.Message, "Annotation")
+                    Exit Sub
                 End Try
-                ' This runs even if the dialog code threw, so the control is marked modified
-                ' either way.
+                ' This runs only when the dialog step above succeeds.
                 Modified = True
                 RaiseEvent NoteAddedOrChanged()
             End If
@@ -161,6 +162,8 @@ Public Class TortenixContactActivityTask
                         frmContactActivity.DisplayNotes(tblContactActivity.Notes, True, tblContactActivity)
                     End If
                 Catch ex As Exception
+                    CoreFunctions.ShowErrorMessage(ex.Message, "Notes")
+                    Exit Sub
                 End Try
                 Modified = True
                 RaiseEvent NoteAddedOrChanged()
@@ -200,7 +203,7 @@ Public Class TortenixContactActivityTask
                 Else
                     dgContactActivity.Rows.Item(dgContactActivity.Rows.Count - 1).Activated = True
                 End If
-                If e.Tool.SharedProps.Caption = "Collapse Detail" Then
+                If m_RibbonTab.Ribbon.ToolbarsManager.Tools.Item("ContactActivity_Expand").SharedProps.Caption = "Collapse Detail" Then
                     'update grid rows to show all data
                     For i As Integer = 0 To dgContactActivity.Rows.Count - 1
                         dgContactActivity.Rows(i).PerformAutoSize()
@@ -297,7 +300,7 @@ Public Class TortenixContactActivityTask
                         Dim tblContactActivityAttachment = New tblContactActivityAttachment
                         ' This case reaches the entity through the list index of the active row,
                         ' where Attach File uses the row's ListObject.
-                        tblContactActivityAttachment.ContactActivityID = m_tblContactActivityList(dgContactActivity.ActiveRow.Index).ContactActivityID
+                        tblContactActivityAttachment.ContactActivityID = m_tblContactActivityList(dgContactActivity.ActiveRow.ListIndex).ContactActivityID
                         tblContactActivityAttachment.AttachmentName = "Image"
                         ' Clipboard images are stored with type Preferences. OpenAttachment sends
                         ' every type other than File to frmAttachmentView.
@@ -312,8 +315,8 @@ Public Class TortenixContactActivityTask
                             CoreFunctions.ShowErrorMessage("The attach image size can not be greater than 2 megabytes", "Upload Attachment")
                         Else
                             tblContactActivityAttachment.Attachment = imgData
-                            m_tblContactActivityList(dgContactActivity.ActiveRow.Index).tblContactActivityAttachments.Add(tblContactActivityAttachment)
-                            m_tblContactActivityList(dgContactActivity.ActiveRow.Index).Attachment = True
+                            m_tblContactActivityList(dgContactActivity.ActiveRow.ListIndex).tblContactActivityAttachments.Add(tblContactActivityAttachment)
+                            m_tblContactActivityList(dgContactActivity.ActiveRow.ListIndex).Attachment = True
                             dgContactActivity.UpdateData()
                             Dim itm = New UltraListViewItem
                             lvAttachments.Items.Add(itm)
@@ -323,7 +326,7 @@ Public Class TortenixContactActivityTask
                         End If
                     ElseIf My.Computer.Clipboard.ContainsAudio() Then
                         Dim tblContactActivityAttachment = New tblContactActivityAttachment
-                        tblContactActivityAttachment.ContactActivityID = m_tblContactActivityList(dgContactActivity.ActiveRow.Index).ContactActivityID
+                        tblContactActivityAttachment.ContactActivityID = m_tblContactActivityList(dgContactActivity.ActiveRow.ListIndex).ContactActivityID
                         tblContactActivityAttachment.AttachmentName = "Audio"
                         tblContactActivityAttachment.AttachmentType = ContactActivityAttachmentTypeEnum.Audio
                         ' Audio is stored exactly as read from the clipboard stream.
@@ -331,8 +334,8 @@ Public Class TortenixContactActivityTask
                         If tblContactActivityAttachment.Attachment.Length / 1024 > (1024 * 2) Then
                             CoreFunctions.ShowErrorMessage("The attach audio size can not be greater than 2 megabytes", "Upload Attachment")
                         Else
-                            m_tblContactActivityList(dgContactActivity.ActiveRow.Index).tblContactActivityAttachments.Add(tblContactActivityAttachment)
-                            m_tblContactActivityList(dgContactActivity.ActiveRow.Index).Attachment = True
+                            m_tblContactActivityList(dgContactActivity.ActiveRow.ListIndex).tblContactActivityAttachments.Add(tblContactActivityAttachment)
+                            m_tblContactActivityList(dgContactActivity.ActiveRow.ListIndex).Attachment = True
                             dgContactActivity.UpdateData()
                             Dim itm = New UltraListViewItem
                             lvAttachments.Items.Add(itm)
@@ -343,7 +346,7 @@ Public Class TortenixContactActivityTask
 
                     ElseIf My.Computer.Clipboard.ContainsText() Then
                         Dim tblContactActivityAttachment = New tblContactActivityAttachment
-                        tblContactActivityAttachment.ContactActivityID = m_tblContactActivityList(dgContactActivity.ActiveRow.Index).ContactActivityID
+                        tblContactActivityAttachment.ContactActivityID = m_tblContactActivityList(dgContactActivity.ActiveRow.ListIndex).ContactActivityID
                         tblContactActivityAttachment.AttachmentName = "Text"
                         tblContactActivityAttachment.AttachmentType = ContactActivityAttachmentTypeEnum.Text
                         ' ASCIIEncoding replaces every character outside 0-127 with '?', so only
@@ -353,8 +356,8 @@ Public Class TortenixContactActivityTask
                         If tblContactActivityAttachment.Attachment.Length / 1024 > (1024 * 2) Then
                             CoreFunctions.ShowErrorMessage("The attach text size can not be greater than 2 megabytes", "Upload Attachment")
                         Else
-                            m_tblContactActivityList(dgContactActivity.ActiveRow.Index).tblContactActivityAttachments.Add(tblContactActivityAttachment)
-                            m_tblContactActivityList(dgContactActivity.ActiveRow.Index).Attachment = True
+                            m_tblContactActivityList(dgContactActivity.ActiveRow.ListIndex).tblContactActivityAttachments.Add(tblContactActivityAttachment)
+                            m_tblContactActivityList(dgContactActivity.ActiveRow.ListIndex).Attachment = True
                             dgContactActivity.UpdateData()
                             Dim itm = New UltraListViewItem
                             lvAttachments.Items.Add(itm)
@@ -372,7 +375,7 @@ Public Class TortenixContactActivityTask
                                     CoreFunctions.ShowErrorMessage("The attach file size can not be greater than 2 megabytes - File '" & filname & "' has been skipped", "Upload Attachment")
                                 Else
                                     Dim tblContactActivityAttachment = New tblContactActivityAttachment
-                                    tblContactActivityAttachment.ContactActivityID = m_tblContactActivityList(dgContactActivity.ActiveRow.Index).ContactActivityID
+                                    tblContactActivityAttachment.ContactActivityID = m_tblContactActivityList(dgContactActivity.ActiveRow.ListIndex).ContactActivityID
                                     Dim fileReader As IO.FileStream
                                     Dim FileSize As Long
                                     fileReader = IO.File.Open(filname, IO.FileMode.Open, IO.FileAccess.Read)
@@ -383,8 +386,8 @@ Public Class TortenixContactActivityTask
                                     tblContactActivityAttachment.AttachmentName = IO.Path.GetFileName(filname)
                                     tblContactActivityAttachment.AttachmentType = ContactActivityAttachmentTypeEnum.File
                                     tblContactActivityAttachment.Attachment = ImageData
-                                    m_tblContactActivityList(dgContactActivity.ActiveRow.Index).tblContactActivityAttachments.Add(tblContactActivityAttachment)
-                                    m_tblContactActivityList(dgContactActivity.ActiveRow.Index).Attachment = True
+                                    m_tblContactActivityList(dgContactActivity.ActiveRow.ListIndex).tblContactActivityAttachments.Add(tblContactActivityAttachment)
+                                    m_tblContactActivityList(dgContactActivity.ActiveRow.ListIndex).Attachment = True
                                     dgContactActivity.UpdateData()
                                     Dim itm = New UltraListViewItem
                                     lvAttachments.Items.Add(itm)
@@ -433,6 +436,8 @@ Public Class TortenixContactActivityTask
                         Dim tblContactActivity As tblContactActivity = CType(dgContactActivity.ActiveRow.ListObject(), tblContactActivity)
                         If AttachmentsHaveBeenRead(tblContactActivity) = False Then
                             DisplayAttachments(tblContactActivity)
+                        Else
+                            DisplayAttachments(tblContactActivity)
                         End If
                     End If
                 End If
@@ -460,8 +465,8 @@ Public Class TortenixContactActivityTask
                 ' This check runs before MarkAsDeleted, so a count of 1 means the attachment being
                 ' removed is the activity's last one. The Has Attachments flag is then cleared and
                 ' the attachment buttons are disabled.
-                If m_tblContactActivityList(dgContactActivity.ActiveRow.Index).tblContactActivityAttachments.Count = 1 Then
-                    m_tblContactActivityList(dgContactActivity.ActiveRow.Index).Attachment = False
+                If m_tblContactActivityList(dgContactActivity.ActiveRow.ListIndex).tblContactActivityAttachments.Count = 1 Then
+                    m_tblContactActivityList(dgContactActivity.ActiveRow.ListIndex).Attachment = False
                     m_RibbonTab.Ribbon.ToolbarsManager.Tools.Item("ContactActivity_OpenAttachment").SharedProps.Enabled = False
                     m_RibbonTab.Ribbon.ToolbarsManager.Tools.Item("ContactActivity_RemoveAttachment").SharedProps.Enabled = False
                 End If
@@ -654,6 +659,7 @@ Public Class TortenixContactActivityTask
                             fs.Flush()
                             fs.Close()
                         Catch ex As Exception
+                            CoreFunctions.ShowMessage("The attachment could not be saved - " & ex.Message, "Save Attachment")
                         Finally
                             If fs IsNot Nothing Then
                                 fs.Close()
