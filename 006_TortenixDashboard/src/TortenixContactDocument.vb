@@ -299,11 +299,13 @@ Public Class TortenixContactDocument
 
             Case "ContactDocuments_OpenAttachment"
                 Dim aItem As Infragistics.Win.UltraWinListView.UltraListViewItem = Me.lvContactDocument.ActiveItem
+                If aItem Is Nothing Then Return True
                 OpenAttachment(aItem)
                 Return True
 
             Case "ContactDocuments_RemoveAttachment"
                 Dim aItem As Infragistics.Win.UltraWinListView.UltraListViewItem = Me.lvContactDocument.ActiveItem
+                If aItem Is Nothing Then Return True
                 Dim ContactDocumentToRemove As tblContactDocument = aItem.Tag
                 Me.lvContactDocument.Items.Remove(aItem)
                 ' The record stays in m_tblContactDocuments and MarkAsDeleted is called on it;
@@ -329,7 +331,7 @@ Public Class TortenixContactDocument
         ' Convert.ToInt32 throws an OverflowException for a stream longer than Int32.MaxValue
         ' bytes.
         Dim streamLength As Integer = Convert.ToInt32(stream.Length)
-        Dim fileData As Byte() = New Byte(streamLength) {}
+        Dim fileData As Byte() = New Byte(streamLength - 1) {}
 
         ' Read the stream into a byte array
         stream.Read(fileData, 0, streamLength)
@@ -357,7 +359,7 @@ Public Class TortenixContactDocument
     Private Sub lvContactDocument_ItemActivated(sender As Object, e As Infragistics.Win.UltraWinListView.ItemActivatedEventArgs) Handles lvContactDocument.ItemActivated
         ' With no items there is nothing to open, so the ribbon tool is left as it is.
         If lvContactDocument.Items.Count = 0 Then Return
-        m_RibbonTab.Ribbon.ToolbarsManager.Tools("ContactActivity_OpenAttachment").SharedProps.Enabled = True
+        m_RibbonTab.Ribbon.ToolbarsManager.Tools("ContactDocuments_OpenAttachment").SharedProps.Enabled = True
     End Sub
 
     Private Sub lvContactDocument_ItemDoubleClick(sender As Object, e As Infragistics.Win.UltraWinListView.ItemDoubleClickEventArgs) Handles lvContactDocument.ItemDoubleClick
@@ -446,7 +448,7 @@ Public Class TortenixContactDocument
                         aFileStream.Flush()
                         aFileStream.Close()
                     Catch ex As Exception
-
+                        CoreV4.CoreFunctions.ShowErrorMessage("Failed to save attachment " & aForm.FileName & " - " & ex.Message, "Save Attachment")
                     Finally
                         ' Closes the stream if an exception occurred before the Close in the Try;
                         ' closing a FileStream a second time after a successful write has no
