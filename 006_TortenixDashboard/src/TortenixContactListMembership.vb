@@ -85,11 +85,11 @@ Public Class TortenixContactListMembership
 
                 If row.HasChanges Then
 
-                    If row.ChangeTracker.State <> DataObject.Models.ObjectState.Deleted Then
+                    If row.ChangeTracker.State = DataObject.Models.ObjectState.Deleted Then
                         cnt = 1
                     Else
-                        ' A deleted row counts the rows for the same list that are not deleted.
-                        ' With two live rows left for that list, cnt is 2 and the save stops with
+                        ' A row that is not deleted counts the rows for the same list that are not deleted.
+                        ' With another live row for that list, cnt is 2 and the save stops with
                         ' the duplicate message.
                         For Each r In m_tblContactListMembers
                             If row.ContactListID = r.ContactListID Then
@@ -101,7 +101,7 @@ Public Class TortenixContactListMembership
 
                     End If
 
-                    ' Changed rows that are not deleted always reach this with cnt = 1 and are
+                    ' Deleted rows always reach this with cnt = 1 and are
                     ' saved.
                     If cnt = 0 OrElse cnt = 1 Then
 
