@@ -53,9 +53,8 @@ Public Class TortenixContactPublishProfile
             m_ContactType = ContactType
             m_ContactID = ContactID
 
-            ' The template list is read only on the first call; later calls keep the list built
-            ' for the contact type passed that first time.
-            If rptList Is Nothing Then GetAvailableDocumentList(ContactType)
+            ' The template list is read again on each call, for the contact type passed.
+            GetAvailableDocumentList(ContactType)
 
 
             Using cContactPublishProfile As New ContactPublishProfile(CoreV4.Common.ConnectionKey)
@@ -187,6 +186,8 @@ Public Class TortenixContactPublishProfile
 
                 Catch ex As Exception
                     CoreV4.CoreFunctions.ShowErrorMessage("Problem found reading " & ReportResources(i), "Read Report Resource")
+                Finally
+                    If oStream IsNot Nothing Then oStream.Dispose()
                 End Try
             End If
         Next
@@ -207,6 +208,7 @@ Public Class TortenixContactPublishProfile
 
         For Each availableItem In lvAvailableDocs.Items
             ContactPublishProfile = New tblContactPublishProfile
+            ContactPublishProfile.ContactPublishProfile = Guid.NewGuid
             ContactPublishProfile.DocumentKey = availableItem.Key
             ' 2 is Email, as InitializeRow maps it; new entries default to Email with text
             ' notification on.
