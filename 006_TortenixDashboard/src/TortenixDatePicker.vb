@@ -35,7 +35,7 @@ Public Class TortenixDatePicker
         Set(ByVal value As DateTime)
             ' dtp1 is set before the tick box, because ticking it copies dtp1.Value back into
             ' m_Value.
-            dtp1.Value = value
+            If value <> Nothing Then dtp1.Value = value
             m_Value = value
 
             ' For a DateTime, Nothing equals DateTime.MinValue, so assigning MinValue unticks the
