@@ -156,10 +156,10 @@ Public Class TortenixDateRange
     ''' </summary>
     Private Sub cbxProvisionType_ValueChanged(sender As Object, e As System.EventArgs)
         If cbxProvisionType.IsItemInList AndAlso rdoProvisionType.Checked Then
-            ChangeProvisionType()
-            ' ChangeProvisionType reads cbxProvisionType.Value itself, not ProvisionType, so this
-            ' order is fine.
+            ' ProvisionType is set first so DateChanged listeners raised by ChangeProvisionType
+            ' read the new value.
             Me.ProvisionType = CType(cbxProvisionType.Value, Guid)
+            ChangeProvisionType()
         End If
     End Sub
     Private Sub cbxProvisionTypeDateRange_ValueChanged(sender As Object, e As System.EventArgs) Handles cbxProvisionTypeDateRange.ValueChanged
@@ -183,8 +183,18 @@ Public Class TortenixDateRange
 
     Private Sub cbxPeriodYear_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Periods only exist in "T" mode, so other modes skip the reload.
-        If m_ProvisionPeriodType = "T" AndAlso cbxPeriodYear.IsItemInList Then
-            ComboLookup.LookupProvisionPeriod(cbxProvisionPeriod, cbxProvisionType.Value, cbxPeriodYear.Value)
+        If cbxPeriodYear.IsItemInList Then
+            If m_ProvisionPeriodType = "T" Then
+                ComboLookup.LookupProvisionPeriod(cbxProvisionPeriod, cbxProvisionType.Value, cbxPeriodYear.Value)
+                If cbxProvisionPeriod.DataSource.count = 0 Then
+                    cbxProvisionPeriod.Visible = False
+                    lblProvisionPeriod.Visible = False
+                Else
+                    cbxProvisionPeriod.Visible = True
+                    lblProvisionPeriod.Visible = True
+                    SetCurrentPeriod()
+                End If
+            End If
             RaiseEvent DateChanged(sender, e)
         End If
     End Sub
@@ -219,6 +229,7 @@ Public Class TortenixDateRange
                 Me.ProvisionType = CType(cbxProvisionTypeAsAtDate.Value, Guid)
             End If
         End If
+        RaiseEvent DateChanged(Me, New EventArgs)
     End Sub
 
     ''' <summary>
@@ -331,6 +342,9 @@ Public Class TortenixDateRange
             Return lastDate.AddDays(1)
         ElseIf rdoProvisionType.Checked Then
             If m_ProvisionPeriodType = "T" Then
+                If cbxProvisionPeriod.SelectedRow Is Nothing Then
+                    Return Date.MinValue.AddDays(1)
+                End If
                 Dim lastDate = CDate(cbxProvisionPeriod.SelectedRow.Cells("ToDate").Value)
                 lastDate = lastDate.Date
                 Return lastDate.AddDays(1)
