@@ -57,6 +57,9 @@ Partial Public Class TortenixEventSchedule
         Me.dgEventSchedules.DataSource = Me.TblEventScheduleBindingSource
 
         ' Handlers are added on each Display call, after the grids are bound.
+        RemoveHandler dgEventDelegates.AfterCellUpdate, AddressOf dgEventDelegates_AfterCellUpdate
+        RemoveHandler dgEventSchedules.AfterCellUpdate, AddressOf dgScheduless_AfterCellUpdate
+        RemoveHandler dgGroupBookings.AfterCellUpdate, AddressOf dgGroupBookings_AfterCellUpdate
         AddHandler dgEventDelegates.AfterCellUpdate, AddressOf dgEventDelegates_AfterCellUpdate
         AddHandler dgEventSchedules.AfterCellUpdate, AddressOf dgScheduless_AfterCellUpdate
         AddHandler dgGroupBookings.AfterCellUpdate, AddressOf dgGroupBookings_AfterCellUpdate
