@@ -122,6 +122,8 @@ Public Class TortenixGovApplication
                     ' sent by UpdateOk.
                     If adj.ChangeTracker.State = DataObject.Models.ObjectState.Added Then
                         m_tblGovApplicationList.Remove(adj)
+                    Else
+                        adj.ChangeTracker.State = DataObject.Models.ObjectState.Deleted
                     End If
                     RefreshGrid()
                     modified()
