@@ -18,7 +18,7 @@ Partial Public Class TortenixLedger
             ' unallocated or aged balances. The outstanding amount is TransValue + PaidValue, e.g.
             ' 100 + -40 adds 60.
             If dl.Status = "D" Then
-                balances.DisputedBalance += dl.TransValue
+                balances.DisputedBalance += (dl.TransValue + dl.PaidValue)
             ElseIf dl.TransValue <> -dl.PaidValue AndAlso dl.TransType <> InvoiceType Then
                 balances.UnallocBalance += (dl.TransValue + dl.PaidValue)
             ElseIf dl.Age = 0 AndAlso dl.TransType = InvoiceType Then
