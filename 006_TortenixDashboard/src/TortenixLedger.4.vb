@@ -276,7 +276,7 @@ ByVal AllocationValue As Decimal)
 
         Using clsLedgerAllocation As New LedgerAllocation(Common.ConnectionKey)
             For Each drTransactionLine In tblDLCredit.tblDLCreditLines
-                dblPaidValue = -drTransactionLine.LineValue - clsLedgerAllocation.GetLineAllocatedValue(120, drTransactionLine.TransLineId, m_tblLedgerAllocationList)
+                dblPaidValue = -drTransactionLine.LineValue + clsLedgerAllocation.GetLineAllocatedValue(120, drTransactionLine.TransLineId, m_tblLedgerAllocationList)
 
                 If dblPaidValue <> 0 Then
 
