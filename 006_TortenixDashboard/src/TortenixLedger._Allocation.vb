@@ -26,7 +26,7 @@ Partial Public Class TortenixLedger
 
 				For Each tblDLCreditLine As tblDLCreditLine In tblDLCredit.tblDLCreditLines
 
-					OutstandingLineValue = tblDLInvoiceLine.LineValue + tblDLInvoiceLine.PaidValue
+					OutstandingLineValue = tblDLInvoiceLine.LineValue + daLedgerAllocation.GetLineAllocatedValue(Ledger.PostType.SalesInvoices, tblDLInvoiceLine.TransLineID, m_tblLedgerAllocationList)
 
 					'Check Outstanding Value of DLCreditLine 
 					Dim OutstandingCreditValue As Decimal = tblDLCreditLine.LineValue * -1 - daLedgerAllocation.GetLineAllocatedValue(Ledger.PostType.SalesCredits, tblDLCreditLine.TransLineID, m_tblLedgerAllocationList)
