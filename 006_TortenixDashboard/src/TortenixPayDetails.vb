@@ -75,6 +75,12 @@ Public Class TortenixPayDetails
         Else
             dtpDateFinished.Checked = False
         End If
+        If tblTeacher.tblContact.DOB.HasValue Then
+            dtpDOB.Value = tblTeacher.tblContact.DOB.Value
+            dtpDOB.Checked = True
+        Else
+            dtpDOB.Checked = False
+        End If
         'Police Check Completed
         If tblTeacher.tblContact.DBSCheck.HasValue Then
             dtpPoliceCheck.Value = tblTeacher.tblContact.DBSCheck.Value
