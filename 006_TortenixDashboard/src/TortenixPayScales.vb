@@ -52,15 +52,18 @@ Public Class TortenixPayScales
             Case "PayScale_RemovePayScale"
                 Dim TeacherPayScale As tblTeacherPayScale
                 Dim pk As Guid = Guid.Empty
+                Dim pkRow As Infragistics.Win.UltraWinGrid.UltraGridRow = Nothing
                 If dgPayScales.Selected.Rows.Count <> 0 Then
-                    pk = DirectCast(dgPayScales.Selected.Rows(0).Cells("TeacherPayScale").Value, Guid)
+                    pkRow = dgPayScales.Selected.Rows(0)
+                    pk = DirectCast(pkRow.Cells("TeacherPayScale").Value, Guid)
                 ElseIf dgPayScales.ActiveCell IsNot Nothing Then
-                    pk = DirectCast(dgPayScales.ActiveCell.Row.Cells("TeacherPayScale").Value, Guid)
+                    pkRow = dgPayScales.ActiveCell.Row
+                    pk = DirectCast(pkRow.Cells("TeacherPayScale").Value, Guid)
                 End If
                 ' Guid.Empty here means neither a selected row nor an active cell was found, so
                 ' nothing is removed.
                 If pk <> Guid.Empty Then
-                    TeacherPayScale = DirectCast(dgPayScales.ActiveRow.ListObject, tblTeacherPayScale)
+                    TeacherPayScale = DirectCast(pkRow.ListObject, tblTeacherPayScale)
                     Debug.Assert(TeacherPayScale IsNot Nothing)
                     TeacherPayScale.MarkAsDeleted()
                     dgPayScales.DataBind()
