@@ -55,7 +55,7 @@ Public Class TortenixPayerSummary
         bsDebtorsLedger.DataSource = (From O In m_vwDebtorsLedgerList
                                       Where O.OutStanding <> 0).ToList
 
-        If m_vwDebtorsLedgerList.Count > 0 Then
+        If bsDebtorsLedger.Count > 0 Then
             gbxLedgerSummary.Visible = True
             StyleLedger()
         Else
