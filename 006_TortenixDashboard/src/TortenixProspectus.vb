@@ -110,6 +110,7 @@ Public Class TortenixProspectus
                     m_ListOfProspectus.Add(m_tblProspectus)
                 End If
                 dgProspectus.DataBind()
+                tbProspectus.Tools("RemoveProspectusItem").SharedProps.Enabled = True
                 ProspectusModified(Me, e)
                 ProspectusAdded = True
 
@@ -132,7 +133,7 @@ Public Class TortenixProspectus
                 End If
                 'remember if there are no more items on the list we need to disable the remove menu item
                 'it appears we already run this code somewhere
-                If m_ListOfProspectus.Count < 1 Then
+                If m_ListOfProspectus.FindAll(Function(p) p.ChangeTracker.State <> ObjectState.Deleted).Count < 1 Then
                     tbProspectus.Tools("RemoveProspectusItem").SharedProps.Enabled = False
                 Else
                     tbProspectus.Tools("RemoveProspectusItem").SharedProps.Enabled = True
@@ -169,7 +170,9 @@ Public Class TortenixProspectus
             prospectusTemp = dgProspectus.ActiveRow.ListObject
             frmProspectus.Display(m_OwnerTypeId, prospectusTemp)
 
-            frmProspectus.ShowDialog()
+            If frmProspectus.ShowDialog() <> DialogResult.OK Then
+                Return
+            End If
             ProspectusModified(Me, New EventArgs)
 
             prospectusTemp.MarkAsModified()
