@@ -293,13 +293,13 @@ Public Class TortenixProvisionType
         ' Display ProvisionPeriod Checkbox
         If ToggleProvisionPeriod Then
             ' This must follow the inner Display call, which always hides this checkbox.
-            chkProvisionPeriod.Visible = True
+            chkProvisionPeriod.Visible = (ProvisionPeriodType = "T")
 
-            ' The period combo's visibility follows the check state. While unchecked, the period
-            ' properties return empty values.
+            ' For term types the period combo's visibility follows the check state. While
+            ' unchecked, the period properties return empty values.
             If ProvisionPeriodChecked Then
                 chkProvisionPeriod.Checked = True
-                cbxProvisionPeriod.Visible = True
+                cbxProvisionPeriod.Visible = (ProvisionPeriodType = "T")
             Else
                 chkProvisionPeriod.Checked = False
                 cbxProvisionPeriod.Visible = False
@@ -380,9 +380,11 @@ Public Class TortenixProvisionType
 
         ' Set Period Year or Default (current academic year)
         If PeriodYear <> 0 Then
+            Dim YearColumn As String = "PeriodYear"
+            If ProvisionPeriodType <> "T" Then YearColumn = "Year"
             For Each ugr As Infragistics.Win.UltraWinGrid.UltraGridRow In cbxPeriodYear.Rows
-                If ugr.Cells("PeriodYear").Value = PeriodYear Then
-                    cbxPeriodYear.Value = ugr.Cells("PeriodYear").Value
+                If ugr.Cells(YearColumn).Value = PeriodYear Then
+                    cbxPeriodYear.Value = ugr.Cells(YearColumn).Value
                     Exit For
                 End If
             Next
@@ -400,7 +402,7 @@ Public Class TortenixProvisionType
             If ProvisionPeriod <> Guid.Empty Then
                 For Each dr As Infragistics.Win.UltraWinGrid.UltraGridRow In cbxProvisionPeriod.Rows
                     If CType(dr.Cells("ID").Value, Guid) = ProvisionPeriod Then
-                        cbxProvisionPeriod.Value = dr.Cells("ProvisionPeriod").Value
+                        cbxProvisionPeriod.Value = dr.Cells("ID").Value
                         Exit For
                     End If
                 Next
