@@ -232,13 +232,15 @@ Public Class TortenixPupilApplication
                                     tblPayslip = pMan.GetPayslip(delApplication.ReceiptID.Value)
                                 End Using
 
-                                ' Each branch ends the loop, so only the first payslip line
-                                ' decides which warning is shown. Cancel on either warning stops
-                                ' the delete and returns False.
+                                ' The receipt's own line decides which warning is shown: a pay
+                                ' slip number other than blank or "0" marks it banked. Cancel on
+                                ' either warning stops the delete and returns False.
+                                Dim receiptBanked As Boolean = False
                                 For Each item In tblPayslip.tblPayslipLines
 
-                                    If item.TransLineNo = delApplication.ReceiptLineNo Then 'we should have the correct line for the Invoice id - need to allow for more than one receipt tho.
+                                    If item.TransLineNo = delApplication.ReceiptLineNo AndAlso item.PaySlipNo <> "" AndAlso item.PaySlipNo <> "0" Then 'we should have the correct line for the Invoice id - need to allow for more than one receipt tho.
 
+                                        receiptBanked = True
                                         result = MessageBox.Show("This Application included a receipt and this receipt has been banked - Note deleting this application will not delete the receipt from the payers account", "Delete Application", MessageBoxButtons.OKCancel)
 
                                         If (result = Windows.Forms.DialogResult.Cancel) Then
@@ -246,16 +248,16 @@ Public Class TortenixPupilApplication
                                         End If
                                         Exit For
 
-                                    Else
-                                        Select Case MessageBox.Show("This Application included a receipt and this receipt has not been banked - Note deleting this application will delete the receipt from the payers account", "Delete Application", MessageBoxButtons.OKCancel)
-                                            Case Windows.Forms.DialogResult.Cancel
-                                                Return False
-                                            Case Windows.Forms.DialogResult.OK
-                                                Exit For
-                                        End Select
                                     End If
 
                                 Next
+
+                                If Not receiptBanked Then
+                                    Select Case MessageBox.Show("This Application included a receipt and this receipt has not been banked - Note deleting this application will delete the receipt from the payers account", "Delete Application", MessageBoxButtons.OKCancel)
+                                        Case Windows.Forms.DialogResult.Cancel
+                                            Return False
+                                    End Select
+                                End If
 
                             End If
 
