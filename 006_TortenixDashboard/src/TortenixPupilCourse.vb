@@ -6,8 +6,8 @@ Imports Infragistics.Win.UltraWinGrid
 Imports Infragistics.Win.UltraWinToolbars
 
 Public Class TortenixPupilCourse
-    Private m_Fromdate As Date
-    Private m_ToDate As Date
+    Private m_Fromdate As Date = New Date(2012, 9, 1)
+    Private m_ToDate As Date = New Date(2013, 8, 31)
 
     Private m_tblPupil As Tortenix.DataObject.Models.tblPupil
     Private m_dModifiedCallback As [Delegate]
@@ -49,8 +49,8 @@ Public Class TortenixPupilCourse
 
         m_tblDiaryVenueList = New List(Of tblDiaryVenue)
 
-        ' Fromdate and ToDate are set only in Load, so the course query below relies on Load
-        ' having run first.
+        ' Fromdate and ToDate hold the school year from declaration and are set again in Load,
+        ' so the course query below does not rely on Load having run first.
         UpdateContext = New Tortenix.DataObject.UpdateContext(Common.CurrenttblUser.UserID, FunctionKey)
 
         ' Clearing keeps the same list instance that the grid's binding source already holds.
@@ -84,6 +84,7 @@ Public Class TortenixPupilCourse
                 ' This is the same venue list that UpdateTuition saves. Display replaces it, so
                 ' earlier entries are dropped.
                 m_frmPupilCourse.Display(frmPupilCourse.sourceType.PupilCourse, m_tblDiaryVenueList, m_tblPupil)
+                Return True
         End Select
 
     End Function
