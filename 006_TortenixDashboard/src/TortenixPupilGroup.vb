@@ -18,7 +18,7 @@ Public Class TortenixPupilGroup
         Try
             AddHandler dgGroup.DoubleClickRow, AddressOf dgGroup_DoubleClickRow
 
-            If Tortenix.CoreV4.Common.Product.Key.ToLower.ToString = "ensemblemanager" Then
+            If Tortenix.CoreV4.Common.Product IsNot Nothing AndAlso Tortenix.CoreV4.Common.Product.Key.ToLower.ToString = "ensemblemanager" Then
                 dgGroup.DisplayLayout.Bands("FK_tblGroupMember_tblGroupMemberBillingPeriod").Hidden = True
             End If
 
