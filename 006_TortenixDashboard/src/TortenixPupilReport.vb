@@ -79,7 +79,7 @@ Public Class TortenixPupilReport
 
                 Case "Reports_PrintReport"
 
-                If dgPupilReports.Rows.Count > 0 Then
+                If dgPupilReports.Rows.Count > 0 AndAlso dgPupilReports.ActiveRow IsNot Nothing Then
 
                     ' PupilProvision is hidden in the grid but still holds the provision ID.
                     Dim pupilProvisionID As Guid = dgPupilReports.ActiveRow.Cells("PupilProvision").Value
@@ -123,6 +123,7 @@ Public Class TortenixPupilReport
             Dim ProvisionID As Guid = e.Row.Cells("PupilProvision").Value
             frmReport.Display(m_dtoPupilReport, m_PupilID, ProvisionID)
             frmReport.ShowDialog()
+            frmReport.Dispose()
         End If
 
     End Sub
