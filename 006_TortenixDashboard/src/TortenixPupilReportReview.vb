@@ -102,6 +102,11 @@ Public Class TortenixPupilReportReview
 
     Private Sub chkLineManager_CheckedChanged(sender As Object, e As EventArgs) Handles chkLineManager.CheckedChanged
         cbxLineManager.Visible = chkLineManager.Checked
+        RefreshData()
+    End Sub
+
+    Private Sub cbxLineManager_ValueChanged(sender As Object, e As EventArgs) Handles cbxLineManager.ValueChanged
+        RefreshData()
     End Sub
 
     Private Sub cbxProvisionPeriod_ValueChanged(sender As Object, e As EventArgs) Handles cbxProvisionPeriod.ValueChanged
