@@ -47,6 +47,8 @@ Public Class TortenixQualifications
                 m_tblTeacher.tblTeacherQualifications.Add(tblStateProvince)
 
                 dgQualifications.DataBind()
+
+                RaiseEvent Modified()
                 Return True
             Case "Qualifications_RemoveQualification"
                 ' With no active row, removal falls back to the first row. An empty grid removes
