@@ -119,7 +119,7 @@ Public Class TortenixReportComment
                     ' If the resource is absent, this returns Nothing and sStream.Length throws,
                     ' which lands in the outer handler.
                     Dim sStream As System.IO.Stream = Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace + ".uk-english-v2-whole.dict")
-                    Dim iBytes(0 To sStream.Length) As Byte
+                    Dim iBytes(0 To sStream.Length - 1) As Byte
                     sStream.Read(iBytes, 0, sStream.Length)
                     'copy stream to disk
                     Dim mWriter As System.IO.StreamWriter = Nothing
