@@ -212,6 +212,7 @@ Public Class TortenixReportDisciplineTechnique
             iDropPosition = selectedMoveTo.Index
 
             Dim selectedMoveFroms As SelectedRowsCollection = CType(e.Data.GetData(GetType(SelectedRowsCollection)), SelectedRowsCollection)
+            If selectedMoveFroms Is Nothing Then Return
             Dim rowEnumerator As RowEnumerator = selectedMoveFroms.GetEnumerator
 
             ' Each selected row is moved to the same drop index in turn.
