@@ -20,6 +20,7 @@ Public Class TortenixResourceHireDetails
 
     Dim Modified As Boolean
     Private m_FunctionKey As String
+    Private m_CellChangeHandler As Infragistics.Win.UltraWinGrid.CellEventHandler
 
     Public Sub New()
         ' This call is required by the Windows Form Designer.
@@ -51,7 +52,10 @@ Public Class TortenixResourceHireDetails
         m_ContainerToolBarManager.Tools("HireDetails_ShowAll").SharedProps.Caption = "Show All"
         GetListOfResourceHireLoans()
         PopulateGrid()
-        AddHandler dgResourceHireLoans.CellChange, New Infragistics.Win.UltraWinGrid.CellEventHandler(AddressOf FormDataChanged)
+        If m_CellChangeHandler Is Nothing Then
+            m_CellChangeHandler = New Infragistics.Win.UltraWinGrid.CellEventHandler(AddressOf FormDataChanged)
+            AddHandler dgResourceHireLoans.CellChange, m_CellChangeHandler
+        End If
         ' Cleared after the grid is filled, so edits made for a previous contact do not carry over
         ' to this one.
         Modified = False
