@@ -24,15 +24,15 @@ Partial Public Class TortenixSchedule
             Me.ContainerToolBarManager.Ribbon.Tabs("Schedule").Groups("Schedule_DiaryView").Visible = False
             Me.ContainerToolBarManager.Ribbon.Tabs("Schedule").Groups("Schedule_Filter").Visible = False
 
-            'Set all buttons not required to begin
-            Me.ContainerToolBarManager.Tools(ToolKey).SharedProps.Visible = False
-
             'Set all buttons required to begin
             Me.ContainerToolBarManager.Tools("Schedule_Activities").SharedProps.Visible = True
             Me.ContainerToolBarManager.Tools("Schedule_Diary").SharedProps.Visible = True
             Me.ContainerToolBarManager.Tools("Schedule_Pupils").SharedProps.Visible = True
             Me.ContainerToolBarManager.Tools("Schedule_NonWorkingTime").SharedProps.Visible = True
             Me.ContainerToolBarManager.Tools("Schedule_WaitingList").SharedProps.Visible = True
+
+            'Set all buttons not required to begin
+            Me.ContainerToolBarManager.Tools(ToolKey).SharedProps.Visible = False
             ' Make-up lesson buttons start hidden on every switch of view.
             Me.ContainerToolBarManager.Tools("Schedule_CreateMakeUpLesson").SharedProps.Visible = False
             Me.ContainerToolBarManager.Tools("Schedule_RemoveMakeUpLesson").SharedProps.Visible = False
