@@ -157,7 +157,7 @@ Partial Public Class TortenixSchedule
             If tblActivityRate IsNot Nothing Then
                 LessonType = tblActivityRate.LessonType
             End If
-            Dim tuitionInfo As New PupilTuition.TuitionInfo With {.Subject = tblPupilWaitingList.Subject, .LessonType = LessonType, .TeachingGroup = " ", .Assessment = tblPupilWaitingList.Assessment, .Duration = tblActivityRate.PupilDuration, .Offset = 0}
+            Dim tuitionInfo As New PupilTuition.TuitionInfo With {.Subject = tblPupilWaitingList.Subject, .LessonType = LessonType, .TeachingGroup = " ", .Assessment = tblPupilWaitingList.Assessment, .Duration = If(tblActivityRate IsNot Nothing, tblActivityRate.PupilDuration, Nothing), .Offset = 0}
 
             ' These checks run on the fully built tuition and detail. The tuition joins
             ' m_tblPupilTuitionList only after all three have run.
