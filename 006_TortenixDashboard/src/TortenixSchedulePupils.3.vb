@@ -54,7 +54,11 @@ Partial Public Class TortenixSchedulePupils
         If dgTuition.Selected.Rows.Count = 0 Then
             dgTuition.Selected.Rows.Add(dgTuition.ActiveRow)
         End If
-        Dim cty = CType(dgTuition.ActiveRow.ListObject, tblPupilProvision)
+        Dim cty = TryCast(dgTuition.ActiveRow.ListObject, tblPupilProvision)
+        If cty Is Nothing Then
+            dgTuition.DisplayLayout.Override.ActiveRowAppearance.ResetForeColor()
+            Return
+        End If
         Dim tuition = cty.tblPupilTuitionDetail.tblPupilTuition
         ' Only the billing period with the latest FromDate for this provision decides the debt
         ' highlight. Billing periods carry no provision, so those starting within the pupil
