@@ -414,6 +414,7 @@ Public Class TortenixSingleResourceHireLoan
                             End If
                             If lastProvisionAssignment Is Nothing = True AndAlso RecordCardType = "R" Then
                                 listResourceHire.Remove(dto)
+                                RefreshGridFilter()
                             Else
                                 CopytblResourceHireLoanToDtoResourceHireLoan(tblResourceHireLoanCopy, dto)
                                 row.Refresh(RefreshRow.ReloadData, True)
