@@ -101,7 +101,10 @@ Public Class TortenixUpdate
 
     <DllImport("wininet.dll", EntryPoint:="InternetGetConnectedStateExA", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> Private Shared Function InternetGetConnectedStateEx(ByRef lpdwFlags As Integer,
        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszConnectionName As String, ByVal dwNameLen As Integer,
-       ByVal dwReserved As Integer) As Long
+       ByVal dwReserved As Integer) As Integer
+    End Function
+
+    <DllImport("user32.dll", SetLastError:=True)> Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
     End Function
 
     Public Sub New()
@@ -155,7 +158,7 @@ Public Class TortenixUpdate
                             Dim sSplit() As String = s.Split(",")
 
                             For Each configName As String In sSplit
-                                If configName.ToLower = Environment.MachineName.ToLower Then
+                                If configName.Trim.ToLower = Environment.MachineName.ToLower Then
                                     AllowAutoUpdateToOccur = True
                                 End If
                             Next
@@ -193,6 +196,7 @@ Public Class TortenixUpdate
 
         Catch ex As Exception
             Debug.Print(String.Format("Start Update failed with error : {0} ", ex.Message))
+            If Not RunningInBackground Then DisplayNotifyBalloon(False, "Tortenix Configuration Manager", "Start Update failed with error : " & ex.Message, BalloonMessageType.Error)
         End Try
     End Sub
     Public Sub Close()
@@ -207,7 +211,7 @@ Public Class TortenixUpdate
                 If Me.NotifyIcon.ContextMenu.MenuItems.Count < 3 Then
                     Me.NotifyIcon.ContextMenu.MenuItems(1).Enabled = False
                 Else
-                    Me.NotifyIcon.ContextMenu.MenuItems(5).Enabled = False
+                    Me.NotifyIcon.ContextMenu.MenuItems(7).Enabled = False
                 End If
                 Dim curbwInfo As New bwInfo(bwProcessTypeEnum.CheckSupportTickets, InBackground)
                 bmAnimateNo = 0
@@ -435,12 +439,12 @@ Public Class TortenixUpdate
         End If
     End Sub
     Private Sub menuItem2_Click(ByVal Sender As System.Object, ByVal e As System.EventArgs)
-        Me.NotifyIcon.ContextMenu.MenuItems(1).Enabled = False
+        Me.NotifyIcon.ContextMenu.MenuItems(2).Enabled = False
         Dim ConnectionStatus As String = "Status: " & GetConnectionState()
 
 
         DisplayNotifyBalloon(False, "Connection State V" & System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).ProductVersion, ConnectionStatus, BalloonMessageType.Info)
-        Me.NotifyIcon.ContextMenu.MenuItems(1).Enabled = True
+        Me.NotifyIcon.ContextMenu.MenuItems(2).Enabled = True
     End Sub
     Private Sub menuItem3_Click(ByVal Sender As System.Object, ByVal e As System.EventArgs)
         Dim CredForm As New frmCredentials
@@ -638,7 +642,9 @@ Public Class TortenixUpdate
             If bmAnimateNo > 3 Then
                 bmAnimateNo = 0
             End If
+            Dim oldIcon As Icon = NotifyIcon.Icon
             NotifyIcon.Icon = Icon.FromHandle(bmTrayAnimate(bmAnimateNo).GetHicon)
+            If oldIcon IsNot Nothing Then DestroyIcon(oldIcon.Handle)
 
         Catch ex As Exception
         End Try
@@ -661,6 +667,7 @@ Public Class TortenixUpdate
                     e.Result = curbwInfo
             End Select
         Catch ex As Exception
+            If TypeOf e.Argument Is bwInfo Then CType(e.Argument, bwInfo).Timer.Stop()
             e.Result = ex
         End Try
 
@@ -692,6 +699,12 @@ Public Class TortenixUpdate
             End Try
 
         ElseIf TypeOf e.Result Is Exception Then
+            Try
+                NotifyIcon.Icon = Icon.FromHandle(bmTray.GetHicon)
+                NotifyIcon.Text = "Tortenix Configuration Manager"
+            Catch ex As Exception
+
+            End Try
             ShowErrorMessage("Background Process failed with error - " & CType(e.Result, Exception).Message, "Tortenix Configuration")
         End If
     End Sub
@@ -798,7 +811,7 @@ Public Class TortenixUpdate
             If Me.NotifyIcon.ContextMenu.MenuItems.Count < 3 Then
                 Me.NotifyIcon.ContextMenu.MenuItems(1).Enabled = True
             Else
-                Me.NotifyIcon.ContextMenu.MenuItems(5).Enabled = True
+                Me.NotifyIcon.ContextMenu.MenuItems(7).Enabled = True
             End If
 
         Catch ex As Exception
@@ -1139,11 +1152,11 @@ Public Class TortenixUpdate
     Public Function FormatLink(line1Text As String, line2Text As String, line1ForeColor As Color, line2ForeColor As Color)
         Dim argb As Integer = line1ForeColor.ToArgb
         argb = (argb And &HFFFFFF)
-        Dim hexColor As String = line1ForeColor.ToArgb.ToString("x6")
+        Dim hexColor As String = argb.ToString("x6")
 
         argb = line2ForeColor.ToArgb
         argb = (argb And &HFFFFFF)
-        Dim c2ColorHex As String = line2ForeColor.ToArgb.ToString("x6")
+        Dim c2ColorHex As String = argb.ToString("x6")
 
         Return String.Format(linkFormatStringMultiLine, line1Text, line2Text, hexColor, c2ColorHex)
     End Function
