@@ -140,6 +140,8 @@ Public Class TortenixUserAccess
 
         Dim ZendevioID = m_OwnertblContact.ZendevioContactID
         m_ZendevioContactModel = Nothing
+        m_CustomerAssociationModel = Nothing
+        Me.LiveAccessEnabled = False
 
         Dim ZendevioProxy As New Global.Zendevio.DataProxy.ZendevioADProxy
         Dim ZendevioContactContext = Await ZendevioProxy.GetUserByIDAsync(ZendevioID.Value, Global.Zendevio.Models.ZendevioEnums.ZendevioContactReadEnum.core)
@@ -170,7 +172,7 @@ Public Class TortenixUserAccess
 
             ' This runs whether or not the account was found. When it was not, the current
             ' customer's association is deleted instead of enabling access. If no association
-            ' matches the current customer, LiveAccessEnabled is not set here.
+            ' matches the current customer, LiveAccessEnabled stays False.
             Dim CustomerAssociationProxy As New DataProxy.CustomerAssociationProxy
             Dim AssociationContext = Await CustomerAssociationProxy.GetCustomerAssociationByZendevioIDAsync(ZendevioID.Value, True)
 
