@@ -111,10 +111,15 @@ Public Class frmActivityClassification
                 dto.ActivityClassificationDsc = tblActivityClassification.ActivityClassificationDsc
 
                 'Hack - Next and previous to force super form to recognise that a record has been added and removed
-                LKbm.Position += 1
-                ' Both steps are needed: each change of position makes the binding manager raise
-                ' its position events, and the net effect leaves the current row where it was.
-                LKbm.Position -= 1
+                If LKbm.Position < LKbm.Count - 1 Then
+                    LKbm.Position += 1
+                    ' Both steps are needed: each change of position makes the binding manager raise
+                    ' its position events, and the net effect leaves the current row where it was.
+                    LKbm.Position -= 1
+                Else
+                    LKbm.Position -= 1
+                    LKbm.Position += 1
+                End If
             End If
             Using phwActivityClassification As New ActivityClassification(ConnectionKey)
                 phwActivityClassification.UpdateActivityClassification(UpdateContext, tblActivityClassification)
