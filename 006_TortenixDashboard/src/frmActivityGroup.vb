@@ -116,9 +116,9 @@ Public Class frmActivityGroup
             Exists = False
         End If
 
-        ' This check runs for new and existing records alike, even when classifications are hidden
+        ' This check runs for new and existing records alike when classifications are enabled
         ' by the education parameter. It returns Guid.Empty, as a load failure does.
-        If cbxActivityClassification.Rows.Count = 0 Then
+        If ParameterEducation.tblParameterEducation(ConnectionKey).UseActivityClassifications AndAlso cbxActivityClassification.Rows.Count = 0 Then
 
             CoreFunctions.ShowErrorMessage("Please define 1 or more Activity Classifications before adding Activity Groups", "Activity Group")
             Return Guid.Empty
@@ -172,6 +172,8 @@ Public Class frmActivityGroup
 
     Public Overrides Function UpdateOK() As Boolean
 
+        Dim addedLookup As dtoActivityGroupLookup = Nothing
+
         Try
 
             '=======================================================================
@@ -194,6 +196,7 @@ Public Class frmActivityGroup
                         dtoLookup = New dtoActivityGroupLookup
                         ' Create A New ListviewItem - and add it to the lookup Transfer Object array List
                         LKView.Add(dtoLookup)
+                        addedLookup = dtoLookup
 
                     End If
                     ' Populate the Lookup data transfer object
@@ -206,11 +209,12 @@ Public Class frmActivityGroup
                     dtoLookup.ActivityClassificationDsc = cbxActivityClassification.Text
 
                     ' Pull the ListViewItem into View - Updating only the Active Row in Browse Mode
+                    Dim startPosition As Integer = LKbm.Position
                     LKbm.Position += 1
                     ' Moving away and back forces the bound list to redraw the current row with
-                    ' the new values. With the line above, the position normally ends where it
-                    ' started.
+                    ' the new values. The position is then restored to where it started.
                     LKbm.Position -= 1
+                    LKbm.Position = startPosition
 
                 End If
 
@@ -231,6 +235,9 @@ Public Class frmActivityGroup
         Catch ex As Exception
 
             ' Catch and throw any UpdateOK errors
+            If addedLookup IsNot Nothing Then
+                LKView.Remove(addedLookup)
+            End If
             Throw ex
 
         End Try
@@ -299,6 +306,14 @@ Public Class frmActivityGroup
     ''' Called after DisplayData, so filling the controls while loading does not set Modified.
     ''' </summary>
     Private Sub AddHandlers()
+
+        RemoveHandler cbxActivityClassification.ValueChanged, AddressOf FormDataChanged
+        RemoveHandler txtActivityGroupDsc.TextChanged, AddressOf FormDataChanged
+        RemoveHandler cbxActivityType.ValueChanged, AddressOf FormDataChanged
+        RemoveHandler rdoContactTime.CheckedChanged, AddressOf FormDataChanged
+        RemoveHandler rdoOtherDirected.CheckedChanged, AddressOf FormDataChanged
+        RemoveHandler rdoUnprogrammed.CheckedChanged, AddressOf FormDataChanged
+        RemoveHandler cbxVATCode.ValueChanged, AddressOf FormDataChanged
 
         AddHandler cbxActivityClassification.ValueChanged, AddressOf FormDataChanged
         AddHandler txtActivityGroupDsc.TextChanged, AddressOf FormDataChanged
