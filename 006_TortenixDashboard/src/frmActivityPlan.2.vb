@@ -304,6 +304,10 @@ Partial Public Class frmActivityPlan
             Case "StartDate"
                 refreshProvisionEndDates(e.Cell.Row)
             Case "NoOfSessions"
+                If IsDBNull(e.Cell.Value) Then
+                    inAmendDurations = False
+                    Exit Sub
+                End If
 
                 ' Zero sessions zeroes all three durations.
                 If e.Cell.Value = 0 Then
@@ -348,6 +352,10 @@ Partial Public Class frmActivityPlan
                 End If
 
             Case "OrderedDuration"
+                If IsDBNull(e.Cell.Value) Then
+                    inAmendDurations = False
+                    Exit Sub
+                End If
 
                 If e.Cell.Value = 0 Then
                     e.Cell.Row.Cells("NoOfSessions").Value = 0
