@@ -364,6 +364,10 @@ Partial Public Class frmActivityPlan
             oprov.EndDate = oprov.StartDate.AddDays(DateDiff(DateInterval.Day, dLastProv.StartDate, dLastProv.EndDate))
 
         End If
+        m_tblActivityPlan.tblProvisions.Add(oprov)
+        bsProvision.DataSource = m_tblActivityPlan.tblProvisions
+        dgProvision.DataSource = bsProvision
+
         Dim dr As Infragistics.Win.UltraWinGrid.UltraGridRow
         For Each dr In dgProvision.Rows
             If CType(dr.Cells("Provision").Value, Guid) = oprov.Provision Then
@@ -372,10 +376,6 @@ Partial Public Class frmActivityPlan
                 dr.Cells("SessionDuration").Value = m_tblProvisionType.DefaultDuration
             End If
         Next
-
-        m_tblActivityPlan.tblProvisions.Add(oprov)
-        bsProvision.DataSource = m_tblActivityPlan.tblProvisions
-        dgProvision.DataSource = bsProvision
     End Sub
 
     Private Sub refreshProvisionEndDates(row As UltraGridRow)
