@@ -25,7 +25,7 @@ Partial Public Class frmActivityPlan
 
 
         ' The limit is inclusive: a description of exactly 50 characters passes.
-        If Me.m_tblActivityPlan.ActivityPlanDsc.Length > 50 Then
+        If txtDescription.Text.Length > 50 Then
             CoreFunctions.ShowErrorMessage("The maximum length for the description is 50 characters in length.", "Activity Plan")
             Return False
         End If
