@@ -54,7 +54,11 @@ Partial Public Class frmActivityPlan
             ' the cache by row position. The restore depends on the rows being in the same order
             ' as when the cache was filled.
             If dgProvisionRow.Cells("EndDate").Value = dgProvisionRow.Cells("StartDate").Value Then
-                dgProvisionRow.Cells("EndDate").Value = m_endDateList.Item(nPos)
+                If nPos < m_endDateList.Count Then
+                    dgProvisionRow.Cells("EndDate").Value = m_endDateList.Item(nPos)
+                Else
+                    m_endDateList.Add(CDate(dgProvisionRow.Cells("EndDate").Value))
+                End If
             Else
                 m_endDateList.Add(CDate(dgProvisionRow.Cells("EndDate").Value))
             End If
