@@ -238,8 +238,13 @@ Partial Public Class frmActivityRate
                     itmLookup.ActivityRateType = tblActivityRate.ActivityRateType
                     ' Moving the lookup position away and back makes controls bound to the list
                     ' re-read the current item, whose fields were set directly above.
-                    LKbm.Position += 1
-                    LKbm.Position -= 1
+                    If LKbm.Position < LKbm.Count - 1 Then
+                        LKbm.Position += 1
+                        LKbm.Position -= 1
+                    Else
+                        LKbm.Position -= 1
+                        LKbm.Position += 1
+                    End If
                 End If
             End If
 
