@@ -1,6 +1,8 @@
 Public Class frmAllocateDebtorTransactions
     Inherits frmProcessBase
 
+    Private m_AllocationErrors As Generic.List(Of DebtorError)
+
     Protected Overrides Sub SetFunctionKey()
         m_FunctionKey = "AllocateDebtorTransactions"
     End Sub
@@ -48,12 +50,21 @@ Public Class frmAllocateDebtorTransactions
             Next
         End Using
 
-        ' Returns True even when some debtors failed.
-        Return True
+        m_AllocationErrors = LedgerAllocationErrors
+
+        ' Returns False when any debtor failed.
+        Return LedgerAllocationErrors.Count = 0
     End Function
 
     Public Overrides Sub ProcessComplete(ByVal result As Boolean)
-        Tortenix.CoreV4.CoreFunctions.ShowMessage("Allocation Complete", "Manage Ledger")
+        Dim Message As String = "Allocation Complete"
+        If m_AllocationErrors IsNot Nothing AndAlso m_AllocationErrors.Count > 0 Then
+            Message = String.Format("Allocation completed with {0} error(s):", m_AllocationErrors.Count)
+            For Each Item As DebtorError In m_AllocationErrors
+                Message &= vbCrLf & String.Format("{0}: {1} - {2}", Item.Number, Item.Debtor, Item.ErrorMessage)
+            Next
+        End If
+        Tortenix.CoreV4.CoreFunctions.ShowMessage(Message, "Manage Ledger")
         Me.Cursor = Cursors.Default
         Me.Close()
     End Sub
