@@ -114,6 +114,7 @@ Public Class frmAnalysisBase
     Public Sub ProgressStart(ByVal ProgressText As String, ByVal ShowLabel As Boolean)
         Dim g As Graphics = statusBar.CreateGraphics
         Dim ProgressWidth As SizeF = g.MeasureString(ProgressText, Font)
+        g.Dispose()
         ' Sizes the text panel to the measured text plus 5 pixels. Text measuring 120.4 gives
         ' CInt(125.4) = 125.
         statusBar.Panels(0).Width = CInt(ProgressWidth.Width + 5)
@@ -146,6 +147,7 @@ Public Class frmAnalysisBase
                 Case "AboutTortenix"
                     Dim frm As New frmAbout
                     frm.ShowDialog()
+                    frm.Dispose()
                 Case "Close"
                     Close()
                 Case "StartAnalysis"
@@ -208,6 +210,8 @@ Public Class frmAnalysisBase
 
                             Tortenix.CoreV4.CoreFunctions.ShowMessage(String.Format("Export Complete - {0} records exported", dgResults.Rows.Count), "Export To Excel")
                             setStatusText("Export Complete")
+                        Else
+                            setStatusText("")
                         End If
 
                     Catch ex As Exception
