@@ -8,6 +8,7 @@ Public Class frmAttachmentView
     ''' </summary>
     Private m_Name As String
     Private m_Attachment As Byte()
+    Private m_ImageStream As IO.MemoryStream
 
     ''' <summary>
     ''' With no type given, the view is chosen from the file name's extension.
@@ -35,7 +36,7 @@ Public Class frmAttachmentView
 
                 Dim ms As New IO.MemoryStream(Attachment)
                 picImage.Image = New Bitmap(ms)
-                ms.Close()
+                m_ImageStream = ms
 
             Catch ex As Exception
 
@@ -50,7 +51,7 @@ Public Class frmAttachmentView
             tcMain.Tabs(1).Selected = True
 
             Dim ms As New IO.MemoryStream(Attachment)
-            Dim encoding As New System.Text.UTF7Encoding
+            Dim encoding As New System.Text.UTF8Encoding
             txtAttachment.Text = encoding.GetString(Attachment)
             ms.Close()
 
@@ -71,7 +72,7 @@ Public Class frmAttachmentView
 
                         Dim ms As New IO.MemoryStream(Attachment)
                         picImage.Image = New Bitmap(ms)
-                        ms.Close()
+                        m_ImageStream = ms
 
                     Catch ex As Exception
 
@@ -82,7 +83,7 @@ Public Class frmAttachmentView
                     tcMain.Tabs(1).Selected = True
 
                     Dim ms As New IO.MemoryStream(Attachment)
-                    Dim encoding As New System.Text.UTF7Encoding
+                    Dim encoding As New System.Text.UTF8Encoding
                     txtAttachment.Text = encoding.GetString(Attachment)
                     ms.Close()
 
@@ -134,7 +135,7 @@ Public Class frmAttachmentView
 
                     Dim fs As IO.FileStream = Nothing
 
-                    ' Write errors are caught and not shown to the user.
+                    ' Write errors are caught and shown to the user.
                     Try
                         ' FileMode.Create overwrites an existing file of that name.
                         fs = IO.File.Open(sd.FileName, IO.FileMode.Create, IO.FileAccess.Write)
@@ -143,7 +144,7 @@ Public Class frmAttachmentView
                         fs.Flush()
                         fs.Close()
                     Catch ex As Exception
-
+                        CoreFunctions.ShowMessage(ex.Message, "Save Attachment")
                     Finally
                         If fs IsNot Nothing Then
                             fs.Close()
@@ -153,6 +154,13 @@ Public Class frmAttachmentView
                 End If
 
         End Select
+    End Sub
+
+    Private Sub frmAttachmentView_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        If m_ImageStream IsNot Nothing Then
+            m_ImageStream.Close()
+            m_ImageStream = Nothing
+        End If
     End Sub
 #End Region
 
