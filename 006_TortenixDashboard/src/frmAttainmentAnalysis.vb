@@ -345,7 +345,7 @@ Public Class frmAttainmentAnalysis
             rwRow = rwEnum.Current
             If rwRow.Cells("ToDate").Value > Now.Date Then
                 cbxProvisionPeriod.Value = rwRow.Cells("ID").Value
-                Exit Sub
+                GoTo PeriodTo
             End If
         End While
 
@@ -354,6 +354,7 @@ Public Class frmAttainmentAnalysis
             cbxProvisionPeriod.Value = cbxProvisionPeriod.Rows(cbxProvisionPeriod.Rows.Count - 1).Cells("ID").Value
         End If
 
+PeriodTo:
         'Now do the same for the period to
         rwEnum = cbxProvisionPeriodTo.Rows.GetEnumerator
         While rwEnum.MoveNext
