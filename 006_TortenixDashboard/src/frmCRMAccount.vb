@@ -246,13 +246,15 @@ Public Class frmCRMAccount
                     LKrow.Town = m_tblContact.Town
                     LKrow.County = m_tblContact.County
                     LKrow.Postcode = m_tblContact.PostCode
-                    LKrow.LandLine1 = m_tblContact.Mobile1
+                    LKrow.LandLine1 = m_tblContact.LandLine1
 
                     ' Moving the position away and straight back makes the binding manager raise
                     ' its position events, so controls bound to the lookup re-read the row just
                     ' edited.
+                    Dim LKpos As Integer = LKbm.Position
                     LKbm.Position += 1
                     LKbm.Position -= 1
+                    LKbm.Position = LKpos
 
                 End If
             End If
@@ -300,6 +302,7 @@ Public Class frmCRMAccount
         m_tblContact.Town = TortenixAddress1.Town
         m_tblContact.County = TortenixAddress1.County
         m_tblContact.PostCode = TortenixAddress1.PostCode
+        m_tblContact.Country = TortenixAddress1.Country
 
         m_tblContact.ContactName = txtName.Text
         m_tblContact.Email = txtEmail.Text
@@ -487,7 +490,12 @@ Public Class frmCRMAccount
             If Save = True Then
                 'Save
                 UpdateData()
-                UpdateOK()
+                Dim strError As String = ValidateData()
+                If Not String.IsNullOrEmpty(strError) Then
+                    ShowErrorMessage(strError, "Contact")
+                    Exit Sub
+                End If
+                If UpdateOK() = False Then Exit Sub
                 Modified = False
             Else
                 Exit Sub
@@ -556,6 +564,7 @@ Public Class frmCRMAccount
     Private Sub UpdateContact()
         ' Reloads the record from the database instead of reusing the in-memory copy, so changes
         ' saved by the other form are picked up.
+        If IsDisposed Then Exit Sub
         Populate(CurDisplayType, m_tblContact.ContactID)
         DisplayData()
         Modified = False
@@ -605,7 +614,12 @@ Public Class frmCRMAccount
             If Save = True Then
                 'Save
                 UpdateData()
-                UpdateOK()
+                Dim strError As String = ValidateData()
+                If Not String.IsNullOrEmpty(strError) Then
+                    ShowErrorMessage(strError, "Contact")
+                    Exit Sub
+                End If
+                If UpdateOK() = False Then Exit Sub
                 Modified = False
             Else
                 Exit Sub
