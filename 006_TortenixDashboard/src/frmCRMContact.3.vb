@@ -279,12 +279,14 @@ Partial Public Class frmCRMContact
                 ContactRow.Town = m_tblContact.Town
                 ContactRow.County = m_tblContact.County
                 ContactRow.Postcode = m_tblContact.PostCode
-                ContactRow.LandLine1 = m_tblContact.Mobile1
+                ContactRow.LandLine1 = m_tblContact.LandLine1
 
                 ' Stepping the position forward and back makes the binding manager raise its
                 ' position events, so controls bound to the lookup re-read the edited row.
+                Dim Pos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = Pos
 
             End If
 
@@ -337,6 +339,13 @@ Partial Public Class frmCRMContact
             .Town = TortenixAddress1.Town
             .County = TortenixAddress1.County
             .PostCode = TortenixAddress1.PostCode
+            .Country = TortenixAddress1.Country
+
+            If TortenixDatePicker1.Checked Then
+                .DOB = TortenixDatePicker1.Value.Date
+            Else
+                .DOB = Nothing
+            End If
 
             .Title = TortenixName1.Title
             .FirstName = TortenixName1.FirstName
