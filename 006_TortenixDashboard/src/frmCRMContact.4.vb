@@ -156,7 +156,12 @@ Partial Public Class frmCRMContact
             bSave = CoreV4.CoreFunctions.Question("You need to save the Contact before you can view the Parent Contact Record Card. Would you like to save?", "Contact")
             If bSave = True Then
                 UpdateData()
-                UpdateOK()
+                Dim strError As String = ValidateData()
+                If Not String.IsNullOrEmpty(strError) Then
+                    CoreV4.CoreFunctions.ShowErrorMessage(strError, "Contact")
+                    Exit Sub
+                End If
+                If UpdateOK() = False Then Exit Sub
                 Modified = False
             Else
                 Exit Sub
@@ -183,7 +188,12 @@ Partial Public Class frmCRMContact
             bSave = CoreV4.CoreFunctions.Question("You need to save the Contact before you can view the Child Contact Record Card. Would you like to save?", "Contact")
             If bSave = True Then
                 UpdateData()
-                UpdateOK()
+                Dim strError As String = ValidateData()
+                If Not String.IsNullOrEmpty(strError) Then
+                    CoreV4.CoreFunctions.ShowErrorMessage(strError, "Contact")
+                    Exit Sub
+                End If
+                If UpdateOK() = False Then Exit Sub
                 Modified = False
             Else
                 Exit Sub
@@ -211,7 +221,12 @@ Partial Public Class frmCRMContact
             bSave = CoreV4.CoreFunctions.Question("You need to save the Contact before you can view the " & sContactCategory & "'s Record Card. Would you like to save?", "Contact")
             If bSave = True Then
                 UpdateData()
-                UpdateOK()
+                Dim strError As String = ValidateData()
+                If Not String.IsNullOrEmpty(strError) Then
+                    CoreV4.CoreFunctions.ShowErrorMessage(strError, "Contact")
+                    Exit Sub
+                End If
+                If UpdateOK() = False Then Exit Sub
                 Modified = False
             Else
                 Exit Sub
@@ -292,6 +307,7 @@ Partial Public Class frmCRMContact
     ''' </summary>
     Private Sub UpdateContact()
         '  Repopulate if subfunction contact saves
+        If IsDisposed Then Exit Sub
 
         Populate(CurDisplayType, m_tblContact.ContactID)
         DisplayData()
@@ -354,7 +370,12 @@ Partial Public Class frmCRMContact
             bSave = CoreV4.CoreFunctions.Question("You need to save the Contact before you can view the " & sContactCategory & "'s Record Card. Would you like to save?", "Contact")
             If bSave = True Then
                 UpdateData()
-                UpdateOK()
+                Dim strError As String = ValidateData()
+                If Not String.IsNullOrEmpty(strError) Then
+                    CoreV4.CoreFunctions.ShowErrorMessage(strError, "Contact")
+                    Exit Sub
+                End If
+                If UpdateOK() = False Then Exit Sub
                 Modified = False
             Else
                 Exit Sub
