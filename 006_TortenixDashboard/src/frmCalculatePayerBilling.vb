@@ -224,6 +224,7 @@ Public Class frmCalculatePayerBilling
 
         'Set counting criteria
         StepCount = 0
+        GroupCalculated = False
 
         ' StepCount is used only for the "Step x of y" progress text. It is one step for the
         ' charging rules, plus one for an individual report or six for a combined report.
@@ -257,8 +258,7 @@ Public Class frmCalculatePayerBilling
         If (optReportType.Value = "I" AndAlso rdoGroupMembership.Checked) OrElse (optReportType.Value = "C" AndAlso chkGroupMembership.Checked) Then
             CurrentStepNo += 1
             lstWarnings.AddRange(CalculateGroupBilling())
-            ' This flag is not reset anywhere in this form. Once set, it stays True for later runs
-            ' on the same instance.
+            ' This flag is reset at the start of each run, so it applies to the current run only.
             GroupCalculated = True
         End If
 
@@ -299,7 +299,7 @@ Public Class frmCalculatePayerBilling
                 StatusText = "Overall Charges can not be set"
                 Using dlAdjustmentItemStatus As New DLInvoice(Common.ConnectionKey)
                     If Not dlAdjustmentItemStatus.SetOverallCharge(UpdateContext, TortenixBillingType1.BillingPeriod) Then
-                        ReportWarning("Overall Charges can not be set")
+                        lstWarnings.Add("Overall Charges can not be set")
                     End If
                 End Using
             End If
@@ -312,7 +312,7 @@ Public Class frmCalculatePayerBilling
                 Using dlAdjustmentItemStatus As New DLInvoice(Common.ConnectionKey)
                     If Not dlAdjustmentItemStatus.SetFreeCharge(UpdateContext, TortenixBillingType1.BillingPeriod, _
                                                         PayerBillingRules.CentreCharge, PayerBillingRules.GroupCharge) Then
-                        ReportWarning("Free Charges can not be set")
+                        lstWarnings.Add("Free Charges can not be set")
                     End If
                 End Using
             End If
