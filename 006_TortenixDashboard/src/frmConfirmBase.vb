@@ -84,6 +84,8 @@ Public Class frmConfirmBase
                     Select Case CoreFunctions.Prompt("Confirm Changes", "Confirm Changes", MessageBoxButtons.YesNoCancel)
                         Case DialogResult.Yes
                             Confirm()
+                        Case DialogResult.No
+                            Modified = False
                         Case DialogResult.Cancel
                             Return
                     End Select
