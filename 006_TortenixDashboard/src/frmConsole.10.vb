@@ -85,14 +85,14 @@ Partial Friend Class frmConsole
             ReqMinor = tConfig.GetReqDatabaseMinor()
             ReqRev = tConfig.GetReqDatabaseRevision()
 
-            ' If either the major or the minor part is behind the required value, this counts as a
-            ' major update.
-            If ReqMajor > DBMajor OrElse ReqMinor > DBMinor Then
+            ' If the major part, or the minor part within the same major, is behind the required
+            ' value, this counts as a major update.
+            If ReqMajor > DBMajor OrElse (ReqMajor = DBMajor AndAlso ReqMinor > DBMinor) Then
                 Common.CurrentDatabaseState = Common.DatabaseStates.UpdateMajor
                 Return True
             End If
 
-            If ReqRev > DBRev Then
+            If ReqMajor = DBMajor AndAlso ReqMinor = DBMinor AndAlso ReqRev > DBRev Then
                 ' An UpdateMajor state already on the shared Common state is not downgraded to
                 ' UpdateMinor.
                 If Common.CurrentDatabaseState <> Common.DatabaseStates.UpdateMajor Then
