@@ -166,6 +166,24 @@ Partial Friend Class frmConsole
                   MenuDockingManager.Tools.Add(toolCompose)
                 End If
                 group.Tools.AddTool(strTool)
+              Case 2
+                Dim group As RibbonGroup
+                If ParentRibbonTab.Groups.Exists(ParentRibbonTab.Key & "/InsightDocuments") Then
+                  group = ParentRibbonTab.Groups(ParentRibbonTab.Key & "/InsightDocuments")
+                Else
+                  group = New RibbonGroup(ParentRibbonTab.Key & "/" & InsightType, InsightType)
+                  ParentRibbonTab.Groups.Add(group)
+                End If
+                strTool = group.Key & "//" & fiInsight.Name
+                If MenuDockingManager.Tools.Exists(strTool) = False Then
+                  Dim toolCompose As New ButtonTool(strTool)
+                  toolCompose.SharedProps.Caption = strDisplayName
+                  toolCompose.SharedProps.AppearancesLarge.Appearance.Image = ilFunctionsBig.Images("Label")
+                  toolCompose.SharedProps.AppearancesSmall.Appearance.Image = ilFunctionsSmall.Images("Label")
+                  toolCompose.SharedProps.Tag = fiInsight.FullName
+                  MenuDockingManager.Tools.Add(toolCompose)
+                End If
+                group.Tools.AddTool(strTool)
               Case 3
                 strTool = ParentRibbonGroup.Key & "//" & fiInsight.Name
                 If MenuDockingManager.Tools.Exists(strTool) = False Then
