@@ -61,6 +61,7 @@ Partial Friend Class frmConsole
         If Not CheckForLoginOK() Then
             ForceClose = True
             Me.Close()
+            Exit Sub
         End If
 
         LastActivityDateStamp = Now
@@ -465,7 +466,8 @@ Partial Friend Class frmConsole
             End If
             ' remove users no longer here
 
-            For Each ebi As UltraExplorerBarItem In UserGroup.Items
+            For idx As Integer = UserGroup.Items.Count - 1 To 0 Step -1
+                Dim ebi As UltraExplorerBarItem = UserGroup.Items(idx)
                 Dim TestResult As Boolean = False
                 For Each UserInfo As dtoCurrentUserInfo In CurrentUserList
                     ' A user is identified by MachineID and UserLogonID joined together, so "PC1"
