@@ -177,6 +177,7 @@ Partial Friend Class frmConsole
                 ElseIf lnpo = -1 Then
                     Tortenix.CoreV4.CoreFunctions.ShowErrorMessage("GetDatabaseMajor returned -1", "Open Database check")
                 End If
+                Return False
 
 
             End Try
@@ -350,7 +351,7 @@ Partial Friend Class frmConsole
                             If strTestError <> "" Then
                                 ' Ok we may have a special error with login
                                 Using Users As User = New User(Common.ConnectionKey)
-                                    Users.LogInvalidLogIn(strPrimaryKey, My.Computer.Name, strTestError)
+                                    Users.LogInvalidLogIn(strUserLogin, My.Computer.Name, strTestError)
                                 End Using
                                 Tortenix.CoreV4.CoreFunctions.ShowMessage(strTestError, "Check User")
                                 Return False
@@ -359,7 +360,7 @@ Partial Friend Class frmConsole
                             If lnpLoopCounter >= 5 Then
                                 strInvalid = "Sorry but this login is not registered as a user in this database"
                                 Using Users As User = New User(Common.ConnectionKey)
-                                    Users.LogInvalidLogIn(strPrimaryKey, My.Computer.Name, strInvalid)
+                                    Users.LogInvalidLogIn(strUserLogin, My.Computer.Name, strInvalid)
                                 End Using
                                 Tortenix.CoreV4.CoreFunctions.ShowMessage(strInvalid, "Check User")
                                 Return False
@@ -383,7 +384,7 @@ Partial Friend Class frmConsole
                     If Common.CurrenttblUser.AllowBackOfficeAccess = False Then
                         Dim strError As String = "Sorry but you have not been allocated access to the Ensemble Back Office System - Please see your office administrator"
                         Using Users As User = New User(Common.ConnectionKey)
-                            Users.LogInvalidLogIn(strPrimaryKey, My.Computer.Name, strError)
+                            Users.LogInvalidLogIn(If(Common.isDomainLogin, strPrimaryKey, strUserLogin), My.Computer.Name, strError)
                         End Using
                         Tortenix.CoreV4.CoreFunctions.ShowMessage(strError, "Check User")
                         Return False
@@ -392,7 +393,7 @@ Partial Friend Class frmConsole
                     If Common.CurrenttblUser.Archive = True Then
                         Dim strError As String = "Sorry but your account has been disabled - Please see your office administrator"
                         Using Users As User = New User(Common.ConnectionKey)
-                            Users.LogInvalidLogIn(strPrimaryKey, My.Computer.Name, strError)
+                            Users.LogInvalidLogIn(If(Common.isDomainLogin, strPrimaryKey, strUserLogin), My.Computer.Name, strError)
                         End Using
                         Tortenix.CoreV4.CoreFunctions.ShowMessage(strError, "Check User")
                         Return False
@@ -400,7 +401,7 @@ Partial Friend Class frmConsole
 
                     ' Save Last Login
                     Try
-                        My.Computer.Registry.SetValue(String.Format("{0}{1}", "HKEY_CURRENT_USER\SOFTWARE\Tortenix\", Tortenix.CoreV4.Common.Product.Key), "UserLoginID", strUserLogin)
+                        If Common.isDomainLogin = False Then My.Computer.Registry.SetValue(String.Format("{0}{1}", "HKEY_CURRENT_USER\SOFTWARE\Tortenix\", Tortenix.CoreV4.Common.Product.Key), "UserLoginID", strUserLogin)
                     Catch ex As Exception
                     End Try
                     bContinue = False
@@ -558,7 +559,7 @@ Partial Friend Class frmConsole
                     End Using
 
                     MenuDockingManager.Ribbon.SelectedTab = MenuDockingManager.Ribbon.Tabs("Home")
-                    tcDisplay.SelectedTab.Key = "TodayPage"
+                    tcDisplay.Tabs("TodayPage").Selected = True
 
                     PaintFormTitleBar()
 
