@@ -32,21 +32,21 @@ Public Class frmContactActivity
             If tblContactActivity.DateStamp < "31-Jul-2014" Then
                 If intRTFPos Then
                     'Show Rich Text
-                    strSubject = Mid(Notes, 10, intRTFPos)
+                    strSubject = Mid(Notes, 10, Math.Max(0, intRTFPos - 10))
                     Dim strRTFData As String = Mid(Notes, intRTFPos)
                     tcCorrespondence.Tabs.Item("RichText").Selected = True
                     rtbRich.Rtf = strRTFData
                     rtbRich.ReadOnly = isReadOnly
                 ElseIf intHTMLPos Then
                     'Show html
-                    strSubject = Mid(Notes, 10, intRTFPos)
+                    strSubject = Mid(Notes, 10, Math.Max(0, intHTMLPos - 10))
                     Dim strHTMLData As String = Notes
                     tcCorrespondence.Tabs.Item("HTML").Selected = True
                     txtHTML.DocumentText = Notes
                 Else
                     'Plain text
                     tcCorrespondence.Tabs.Item("PlainText").Selected = True
-                    strSubject = Mid(Notes, 10, intSubjectPos)
+                    strSubject = Mid(Notes, 10, Math.Max(0, intSubjectPos - 10))
                     Dim strPlainData As String = Mid(Notes, intSubjectPos + 1)
                     txtPlain.Text = Notes
                     txtPlain.ReadOnly = isReadOnly
@@ -62,7 +62,7 @@ Public Class frmContactActivity
                 Else
                     'Plain text
                     tcCorrespondence.Tabs.Item("PlainText").Selected = True
-                    strSubject = Mid(Notes, 10, intSubjectPos)
+                    strSubject = Mid(Notes, 10, Math.Max(0, intSubjectPos - 10))
                     Dim strPlainData As String = Mid(Notes, intSubjectPos + 1)
                     txtPlain.Text = Notes
                     txtPlain.ReadOnly = isReadOnly
