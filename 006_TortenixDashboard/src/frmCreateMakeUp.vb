@@ -82,6 +82,7 @@ Public Class frmCreateMakeUp
         For Each row In dgDiaryUserOrg.Rows
             row.Cells("CoverTeacher").Value = row.Cells("ContactId").Value
         Next
+        Me.Modified = False
 
         'How much teacher involvement is there?
         If m_drDiaryVenue.tblDiaryUsers.Count = 1 Then
