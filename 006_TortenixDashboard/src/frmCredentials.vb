@@ -8,10 +8,17 @@ Imports Tortenix.CoreV4
 ''' </summary>
 Public Class frmCredentials
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Sub frmCredentials_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
-            Dim l As New Bitmap(StyleManager.Logo32)
-            Me.Icon = Drawing.Icon.FromHandle(l.GetHicon)
+            Using l As New Bitmap(StyleManager.Logo32)
+                Dim hIcon As IntPtr = l.GetHicon
+                Using tmpIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
+                    Me.Icon = CType(tmpIcon.Clone, Drawing.Icon)
+                End Using
+                DestroyIcon(hIcon)
+            End Using
         Catch ex As Exception
 
         End Try
@@ -30,14 +37,14 @@ Public Class frmCredentials
             txtIPPassword.Text = ConnectorSharedData.curConnectionSettings.IPPhonePwd
             txtIPPassword1.Text = ConnectorSharedData.curConnectionSettings.IPPhonePwd
         Catch ex As Exception
-
+            CoreFunctions.ShowErrorMessage(ex.Message, "Settings")
         End Try
 
     End Sub
 
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
         ' On a mismatch nothing is saved and the dialog stays open.
-        If txtPassword.Text = txtPassword1.Text Then
+        If txtPassword.Text = txtPassword1.Text AndAlso txtIPPassword.Text = txtIPPassword1.Text Then
             ConnectorSharedData.curConnectionSettings.ProxyUsername = txtUsername.Text
             ConnectorSharedData.curConnectionSettings.ProxyPassword = txtPassword.Text
             ConnectorSharedData.curConnectionSettings.ProxyServer = txtProxyServer.Text
