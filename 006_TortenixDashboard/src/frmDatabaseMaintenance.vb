@@ -39,7 +39,7 @@ Public Class frmDatabaseMaintenance
         Me.tabControl.Tabs(0).Selected = True
 
         'Only the vendor's own machines may reconfigure the database
-        If Mid(My.Computer.Name.ToLower, 1, 7) <> "tortenix" Then
+        If Mid(My.Computer.Name.ToLower, 1, 8) <> "tortenix" Then
 
             ' Only the ribbon group's instance is removed; the tool stays in tbManager.Tools, and
             ' the matching panel on the overview page is hidden next.
