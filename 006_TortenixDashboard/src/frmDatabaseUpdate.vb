@@ -38,7 +38,7 @@ Public Class frmDatabaseUpdate
     Public Sub Display(RunOption As DatabaseUpdateOptions)
         m_RunOption = RunOption
         BeginUpdate()
-        Me.ShowDialog()
+        If BackgroundWorker.IsBusy Then Me.ShowDialog()
     End Sub
 
     Private Sub BeginUpdate()
@@ -64,7 +64,7 @@ Public Class frmDatabaseUpdate
 
             ' The name has minute resolution, and the StreamWriter(path) constructor overwrites an
             ' existing file of that name.
-            LogFile = diLogFolder.FullName & "\DatabaseUpdateLog-" & Format(Now, "yyMMddhhmm") & ".log"
+            LogFile = diLogFolder.FullName & "\DatabaseUpdateLog-" & Format(Now, "yyMMddHHmm") & ".log"
 
             ' The writer stays open for the whole run. ProgressChanged writes to it and
             ' RunWorkerCompleted closes it, both on the UI thread.
@@ -162,8 +162,8 @@ Public Class frmDatabaseUpdate
         btnClose.Enabled = True
         btnDetails.Enabled = True
         StatusBar.Panels.Item(1).ProgressBarInfo.Value = StatusBar.Panels.Item(1).ProgressBarInfo.Maximum
-        ' Success is judged only by CurrentDatabaseState as left by DoWork.
-        If CurrentDatabaseState = Common.DatabaseStates.None Then
+        ' Success is judged by the worker finishing without an error and by CurrentDatabaseState as left by DoWork.
+        If e.Error Is Nothing AndAlso CurrentDatabaseState = Common.DatabaseStates.None Then
 
             lblStatus.Text = "Database Update Completed"
             btnClose.Text = "Continue"
