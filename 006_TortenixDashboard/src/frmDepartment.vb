@@ -123,13 +123,15 @@ PopExit:
                     ' -- Update the Lookup DataView so that it immediately reflects changes made
                     ' -- in the Record Card.  This prevents the user from having to reenter the
                     ' -- the Record Card because the list is out of synch with the database record.
+                    Dim LKpos As Integer = LKbm.Position
                     LKbm.Position += 1
                     LKbm.Position -= 1
+                    LKbm.Position = LKpos
                 End If
             End If
 
-            ' The short description is blanked on every save, whatever it held before.
-            tblDepartment.DepartmentShortDsc = ""
+            ' A new record gets an empty short description; a stored one is kept.
+            If tblDepartment.DepartmentShortDsc Is Nothing Then tblDepartment.DepartmentShortDsc = ""
 
             ' --- Update the record
             Using Dp As Department = New Department(ConnectionKey)
