@@ -111,7 +111,7 @@ Public Class frmDisplayBingMap
         Else
             If deltaY < 0 Then
                 If deltaX < 0 Then
-                    AngleDegs = 270 + Math.Atan(-deltaX / -deltaY) * 180 / Math.PI
+                    AngleDegs = 270 + Math.Atan(-deltaY / -deltaX) * 180 / Math.PI
                 Else
                     AngleDegs = Math.Atan(deltaX / -deltaY) * 180 / Math.PI
                 End If
@@ -119,7 +119,7 @@ Public Class frmDisplayBingMap
                 If deltaX < 0 Then
                     AngleDegs = 180 + Math.Atan(-deltaX / deltaY) * 180 / Math.PI
                 Else
-                    AngleDegs = 90 + Math.Atan(deltaX / deltaY) * 180 / Math.PI
+                    AngleDegs = 90 + Math.Atan(deltaY / deltaX) * 180 / Math.PI
                 End If
             End If
         End If
@@ -137,11 +137,14 @@ Public Class frmDisplayBingMap
 
             End Using
 
-            Dim gpath As New System.Drawing.Drawing2D.GraphicsPath(Drawing2D.FillMode.Alternate)
-            If XYS.Count > 0 Then
-                gpath.AddLines(XYS.ToArray)
-                e.Graphics.DrawPath(New Pen(Brushes.CadetBlue, 2), gpath)
-            End If
+            Using gpath As New System.Drawing.Drawing2D.GraphicsPath(Drawing2D.FillMode.Alternate)
+                If XYS.Count > 0 Then
+                    gpath.AddLines(XYS.ToArray)
+                    Using routePen As New Pen(Brushes.CadetBlue, 2)
+                        e.Graphics.DrawPath(routePen, gpath)
+                    End Using
+                End If
+            End Using
         End If
     End Sub
     Private Sub imgMap_Resize(sender As Object, e As EventArgs) Handles imgMap.Resize
