@@ -70,8 +70,9 @@ Public Class frmEditBase
             Else
                 Return True
             End If
-        Catch
+        Catch ex As Exception
             ' Any exception, including one thrown by ApplyChanges, keeps the form open.
+            CoreFunctions.ShowErrorMessage("RequestUpdate - " & ex.Message, "RequestUpdate")
             Return False
         End Try
     End Function
