@@ -29,6 +29,7 @@ Public Class frmEmailContactActivity
         ' ShowDialog is modal, so every field the toolbar handlers use must be set before this
         ' line.
         Me.ShowDialog()
+        PrintBrowser.Dispose()
     End Sub
     Private Sub tbManager_ToolClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles tbManager.ToolClick
         Select Case e.Tool.Key
@@ -58,7 +59,7 @@ Public Class frmEmailContactActivity
                     PrintHTML = Mid(PrintHTML, 1, lStart) & Source.ToString & Mid(PrintHTML, lStart + 1)
                 End If
 
-                PrintBrowser.Document.Write(PrintHTML)
+                PrintBrowser.Document.OpenNew(True).Write(PrintHTML)
                 ' Lets the written page render before the print dialog opens.
                 Application.DoEvents()
                 PrintBrowser.ShowPrintDialog()
