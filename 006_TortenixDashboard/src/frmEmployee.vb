@@ -184,8 +184,9 @@ Public Class frmEmployee
                     objEmployee.LastName = tblEmployee.tblContact.LastName
                     ' Moving the position away and back pushes the changed name values to anything
                     ' bound to the lookup list.
+                    Dim lookupPosition As Integer = LKbm.Position
                     LKbm.Position += 1
-                    LKbm.Position -= 1
+                    LKbm.Position = lookupPosition
                 End If
             End If
 
