@@ -119,11 +119,11 @@ Public Class frmEnterManualCreditLine
 
         Dim pfinParameterRecord As tblParameterFinance = ParameterFinance.tblParameterFinance(Common.ConnectionKey)
         If pfinParameterRecord.AllowNegativePostings = True Then
-            ' A mask of 4 integer and 2 decimal digits allows values up to 9999.99, and the
+            ' A mask of 6 integer and 2 decimal digits allows values up to 999999.99, and the
             ' leading minus permits negative entry.
-            txtLineValue.MaskInput = "{currency:-4.2}"
+            txtLineValue.MaskInput = "{currency:-6.2}"
         Else
-            txtLineValue.MaskInput = "{currency:4.2}"
+            txtLineValue.MaskInput = "{currency:6.2}"
         End If
         pfinParameterRecord = Nothing
 
