@@ -142,11 +142,12 @@ Namespace Models
         End Sub
         ''' <summary>
         ''' The name is read from the school's own contact. If tblContactBySchoolID is Nothing, this
-        ''' throws NullReferenceException. That happens after ClearNavigationProperties, or after
-        ''' SchoolID has been changed to a key that contact does not carry.
+        ''' is "". That happens after ClearNavigationProperties, or after SchoolID has been changed
+        ''' to a key that contact does not carry.
         ''' </summary>
         Public ReadOnly Property RecordCardDsc As String Implements IRecordCard.RecordCardDsc
             Get
+                If Me.tblContactBySchoolID Is Nothing Then Return ""
                 Return Me.tblContactBySchoolID.ContactName
             End Get
         End Property
@@ -344,6 +345,7 @@ Namespace Models
                     Return True
                 Case GetType(tblGovApplication)
                     Me.tblGovApplicationBySchoolID.Remove(DirectCast(Entity, tblGovApplication))
+                    Me.tblGovApplicationByReferredToSchoolID.Remove(DirectCast(Entity, tblGovApplication))
                     Return True
                 Case GetType(tblGovApplication)
                     Me.tblGovApplicationByReferredToSchoolID.Remove(DirectCast(Entity, tblGovApplication))
