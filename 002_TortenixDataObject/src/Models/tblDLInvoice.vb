@@ -223,6 +223,7 @@ Public Class tblDLInvoice
                 Return True
             Case GetType(tblGroupMemberBillingPeriod)
                 Me.tblGroupMemberBillingPeriodBySponsorInvoiceTransID.Remove(DirectCast(Entity, tblGroupMemberBillingPeriod))
+                Me.tblGroupMemberBillingPeriodByInvoiceTransID.Remove(DirectCast(Entity, tblGroupMemberBillingPeriod))
                 Return True
             Case GetType(tblGroupMemberBillingPeriod)
                 Me.tblGroupMemberBillingPeriodByInvoiceTransID.Remove(DirectCast(Entity, tblGroupMemberBillingPeriod))
@@ -250,12 +251,14 @@ Public Class tblDLInvoice
                 Return True
             Case GetType(tblSubscriptionApplication)
                 Me.tblSubscriptionApplicationByInvoiceTransID.Remove(DirectCast(Entity, tblSubscriptionApplication))
+                Me.tblSubscriptionApplicationBySponsorInvoiceTransID.Remove(DirectCast(Entity, tblSubscriptionApplication))
                 Return True
             Case GetType(tblSubscriptionApplication)
                 Me.tblSubscriptionApplicationBySponsorInvoiceTransID.Remove(DirectCast(Entity, tblSubscriptionApplication))
                 Return True
             Case GetType(tblSubscriptionMemberBillingPeriod)
                 Me.tblSubscriptionMemberBillingPeriodByInvoiceTransID.Remove(DirectCast(Entity, tblSubscriptionMemberBillingPeriod))
+                Me.tblSubscriptionMemberBillingPeriodBySponsorInvoiceTransID.Remove(DirectCast(Entity, tblSubscriptionMemberBillingPeriod))
                 Return True
             Case GetType(tblSubscriptionMemberBillingPeriod)
                 Me.tblSubscriptionMemberBillingPeriodBySponsorInvoiceTransID.Remove(DirectCast(Entity, tblSubscriptionMemberBillingPeriod))
@@ -265,6 +268,7 @@ Public Class tblDLInvoice
                 Return True
             Case GetType(tblPupilBillingPeriod)
                 Me.tblPupilBillingPeriodByInvoiceTransID.Remove(DirectCast(Entity, tblPupilBillingPeriod))
+                Me.tblPupilBillingPeriodBySubsidyInvoiceTransID.Remove(DirectCast(Entity, tblPupilBillingPeriod))
                 Return True
             Case GetType(tblPupilBillingPeriod)
                 Me.tblPupilBillingPeriodBySubsidyInvoiceTransID.Remove(DirectCast(Entity, tblPupilBillingPeriod))
