@@ -276,9 +276,9 @@ Public Class tblLedgerCode
             Me.tblGroups.Remove(CType(Entity, tblGroup))
             Return True
         ElseIf TypeOfEntity Is GetType(tblParameterFinance) Then
-            ' As in AddEntityToCollection, a tblParameterFinance is removed only from
-            ' tblParameterFinanceByDefaultLedgerCodeForHires.
+            ' A tblParameterFinance is removed from both of its collections.
             Me.tblParameterFinanceByDefaultLedgerCodeForHires.Remove(CType(Entity, tblParameterFinance))
+            Me.tblParameterFinanceByDDLedgerCodeID.Remove(CType(Entity, tblParameterFinance))
             Return True
         ElseIf TypeOfEntity Is GetType(tblParameterFinance) Then
             Me.tblParameterFinanceByDDLedgerCodeID.Remove(CType(Entity, tblParameterFinance))
