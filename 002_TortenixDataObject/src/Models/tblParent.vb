@@ -458,10 +458,10 @@ Public Class tblParent
 
         Select Case Entity.GetType()
 
-            ' As with adding, only the first matching Case runs, so removal acts on
-            ' tblPupilByParent1ContactID.
+            ' Only the first matching Case runs, so it removes from both collections.
             Case GetType(tblPupil)
                 Me.tblPupilByParent1ContactID.Remove(Entity)
+                Me.tblPupilByParent2ContactID.Remove(Entity)
                 Return True
             Case GetType(tblPupil)
                 Me.tblPupilByParent2ContactID.Remove(Entity)
