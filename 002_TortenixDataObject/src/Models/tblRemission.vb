@@ -208,6 +208,7 @@ Public Class tblRemission
 				Return True
 			Case GetType(tblGroupMemberBillingPeriod)
 				Me.tblGroupMemberBillingPeriodByRemission.Remove(Entity)
+				Me.tblGroupMemberBillingPeriodByPayerRemission.Remove(Entity)
 				Return True
 			Case GetType(tblGroupMemberBillingPeriod)
 				Me.tblGroupMemberBillingPeriodByPayerRemission.Remove(Entity)
@@ -220,12 +221,14 @@ Public Class tblRemission
 				Return True
 			Case GetType(tblPupilApplication)
 				Me.tblPupilApplicationByPayerTuitionRemission.Remove(Entity)
+				Me.tblPupilApplicationByTuitionRemission.Remove(Entity)
 				Return True
 			Case GetType(tblPupilApplication)
 				Me.tblPupilApplicationByTuitionRemission.Remove(Entity)
 				Return True
 			Case GetType(tblPupilBillingPeriod)
 				Me.tblPupilBillingPeriodByRemission.Remove(Entity)
+				Me.tblPupilBillingPeriodByPayerRemission.Remove(Entity)
 				Return True
 			Case GetType(tblPupilBillingPeriod)
 				Me.tblPupilBillingPeriodByPayerRemission.Remove(Entity)
@@ -241,24 +244,28 @@ Public Class tblRemission
 				Return True
 			Case GetType(tblResourceApplication)
 				Me.tblResourceApplicationByPayerRemission.Remove(Entity)
+				Me.tblResourceApplicationByRemission.Remove(Entity)
 				Return True
 			Case GetType(tblResourceApplication)
 				Me.tblResourceApplicationByRemission.Remove(Entity)
 				Return True
 			Case GetType(tblResourceHireLoanBillingPeriod)
 				Me.tblResourceHireLoanBillingPeriodByRemission.Remove(Entity)
+				Me.tblResourceHireLoanBillingPeriodByPayerRemission.Remove(Entity)
 				Return True
 			Case GetType(tblResourceHireLoanBillingPeriod)
 				Me.tblResourceHireLoanBillingPeriodByPayerRemission.Remove(Entity)
 				Return True
 			Case GetType(tblSubscriptionApplication)
 				Me.tblSubscriptionApplicationByRemissionID.Remove(Entity)
+				Me.tblSubscriptionApplicationByPayerRemissionID.Remove(Entity)
 				Return True
 			Case GetType(tblSubscriptionApplication)
 				Me.tblSubscriptionApplicationByPayerRemissionID.Remove(Entity)
 				Return True
 			Case GetType(tblSubscriptionMemberBillingPeriod)
 				Me.tblSubscriptionMemberBillingPeriodByRemission.Remove(Entity)
+				Me.tblSubscriptionMemberBillingPeriodByPayerRemission.Remove(Entity)
 				Return True
 			Case GetType(tblSubscriptionMemberBillingPeriod)
 				Me.tblSubscriptionMemberBillingPeriodByPayerRemission.Remove(Entity)
