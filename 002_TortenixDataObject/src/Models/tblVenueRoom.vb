@@ -122,6 +122,7 @@ Public Class tblVenueRoom
         Select Case Entity.GetType()
             Case GetType(tblDiaryVenue)
                 tblDiaryVenueByVenueRoom.Remove(Entity)
+                tblDiaryVenueByOrgVenueRoom.Remove(Entity)
                 Return True
         End Select
 
