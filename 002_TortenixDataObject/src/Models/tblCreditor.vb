@@ -495,9 +495,9 @@ Public Class tblCreditor
     Public ReadOnly Property RecordCardDsc As String Implements IRecordCard.RecordCardDsc
         Get
 
-            ' This needs a contact and throws when tblContact is Nothing. For an individual with
-            ' Title "Mr", FirstName "Ann" and LastName "Lee", it gives "Mr Ann Lee"; otherwise it
-            ' gives ContactName.
+            ' This is "" when tblContact is Nothing. For an individual with Title "Mr", FirstName
+            ' "Ann" and LastName "Lee", it gives "Mr Ann Lee"; otherwise it gives ContactName.
+            If Me.tblContact Is Nothing Then Return ""
             If Me.tblContact.Individual Then
                 Return Me.tblContact.Title + " " + Me.tblContact.FirstName + " " + Me.tblContact.LastName
             Else
