@@ -84,12 +84,12 @@ Public Class tblTeacher
     End Sub
 
     ''' <summary>
-    ''' Requires tblContact, which is Nothing after the teacher is deleted or after a key change
-    ''' drops it; reading this then throws. A Nothing name part reads as empty, so "Ann" and Nothing
-    ''' give "Ann ".
+    ''' tblContact is Nothing after the teacher is deleted or after a key change drops it; this
+    ''' is then "". A Nothing name part reads as empty, so "Ann" and Nothing give "Ann ".
     ''' </summary>
     Public ReadOnly Property RecordCardDsc As String Implements IRecordCard.RecordCardDsc
         Get
+            If Me.tblContact Is Nothing Then Return ""
             Return Me.tblContact.FirstName & " " & Me.tblContact.LastName
         End Get
     End Property
