@@ -238,7 +238,8 @@ Public Class tblNTC
 
     Public ReadOnly Property RecordCardDsc As String Implements IRecordCard.RecordCardDsc
         Get
-            ' Needs tblContact to be set; it is Nothing after deletion clears the link.
+            ' tblContact is Nothing after deletion clears the link; the description is then "".
+            If Me.tblContact Is Nothing Then Return ""
             If Me.tblContact.Individual Then
                 Return Me.tblContact.LastName & " " & Me.tblContact.FirstName
             Else
