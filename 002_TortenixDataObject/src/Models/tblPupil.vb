@@ -51,9 +51,10 @@ Partial Public Class tblPupil
 
     Public ReadOnly Property RecordCardDsc As String Implements IRecordCard.RecordCardDsc
         Get
-            ' This needs tblContact to be set. Deletion clears the navigation properties, and
-            ' changing PupilID to a key the contact does not share also drops the contact; after
-            ' either, this throws. A name part that is Nothing concatenates as empty text.
+            ' Deletion clears the navigation properties, and changing PupilID to a key the contact
+            ' does not share also drops the contact; after either, this is "". A name part that is
+            ' Nothing concatenates as empty text.
+            If Me.tblContact Is Nothing Then Return ""
             Return Me.tblContact.FirstName + " " + Me.tblContact.LastName
         End Get
     End Property
