@@ -138,7 +138,7 @@ Public Class ActivityRate
     ''' back. An empty ActivityRateType adds no filter.
     ''' </summary>
     Function ActivityRateLookup(ByVal IncludeArchive As Boolean, ByVal ActivityRateType As String, Optional ByVal IncludeUnspecified As Boolean = False) As List(Of dtoActivityRateLookup)
-        Dim ActivtyLookup As New DataObjectLookupBase(Of dtoActivityRateLookup)
+        Dim ActivtyLookup As DataObjectLookupBase(Of dtoActivityRateLookup) = Nothing
         Dim Cache As New LookupBase(Of dtoActivityRateLookup)(ConnectionKey)
         If Connector.ConnectorSharedData.isTortenixLive = False Then
             ActivtyLookup = Cache.GetLookupCache("ActivityRate")
