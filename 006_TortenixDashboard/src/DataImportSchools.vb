@@ -156,7 +156,7 @@ Public Class DataImportSchools
         Dim SecondaryLastName As String = ""
         Dim CellCount As Integer = 0
         Dim BillingPeriod As String = ""
-        Dim NumberOfErrors As Integer = 0
+        Dim NumberOfErrors As Integer = validationResult.InvalidData.Count
         ' Cells are read by position: the nth entry in ValidHeaders is taken from cell n of
         ' the row. The headers must therefore be enumerated in column order, starting at 0
         ' with no gaps. Otherwise every value shifts to the wrong field.
@@ -256,7 +256,7 @@ Public Class DataImportSchools
         If m_lkListProvisionType.Count = 0 Then
             validationResult.InvalidData.Add("Please enter at least 1 Provision Type before importing Schools.")
         End If
-        If NumberOfErrors = 0 Then
+        If validationResult.InvalidData.Count = NumberOfErrors Then
             validationData.ValidData.Add(wRow)
         Else
             validationData.InvalidData.Add(wRow)
@@ -288,7 +288,7 @@ Public Class DataImportSchools
         Dim ThirdLastName As String = ""
         Dim CellCount As Integer = 0
         Dim BillingPeriod As String = ""
-        Dim NumberOfErrors As Integer = 0
+        Dim NumberOfErrors As Integer = validationResult.InvalidData.Count
         ' The school lookup is loaded on every call, that is once per validated row.
         Dim CurrentSchoolLookupLookup As List(Of dtoSchoolLookup) = Nothing
         Using CurrentSchool As New School(m_ConnectionKey)
@@ -404,7 +404,7 @@ Public Class DataImportSchools
         If RequiredCountHit < DataImportCommon.GetNoOfRequiredColumns() Then
             validationResult.InvalidData.Add("ERROR - column headers School Name and School Type are Required.")
         End If
-        If NumberOfErrors = 0 Then
+        If validationResult.InvalidData.Count = NumberOfErrors Then
             validationData.ValidData.Add(wRow)
         Else
             validationData.InvalidData.Add(wRow)
