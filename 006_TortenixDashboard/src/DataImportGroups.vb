@@ -73,7 +73,7 @@ Public Class DataImportGroups
 		Dim TempLastName As String = ""
 
 
-		Dim ErrorCount As Integer = 0
+		Dim ErrorCount As Integer = validationResult.InvalidData.Count
 
 
 		' h counts headers in enumeration order and is used as the cell index, so the Nth header
@@ -182,7 +182,7 @@ Public Class DataImportGroups
 			validationResult.InvalidData.Add("ERROR - column headers Group Name, Genre (if used), Funding (if used), Area (if used) & Department (if used) are Required.")
 		End If
 
-		If ErrorCount = 0 Then
+		If validationResult.InvalidData.Count = ErrorCount Then
 			validationData.ValidData.Add(wRow)
 		Else
 			validationData.InvalidData.Add(wRow)
