@@ -204,7 +204,7 @@ Public Class DataImportResourceHires
         Dim refId As String = ""
         Dim centreName As String = ""
 
-        Dim ErrorCount As Int32 = 0
+        Dim ErrorCount As Int32 = validationResult.InvalidData.Count
         Dim colCounter As Int32 = 0
 
         ' colCounter advances once per header, so cell colCounter is read as the column of this
@@ -320,7 +320,7 @@ Public Class DataImportResourceHires
 
         End If
 
-        If ErrorCount = 0 Then
+        If validationResult.InvalidData.Count = ErrorCount Then
             validationData.ValidData.Add(wRow)
         Else
             validationData.InvalidData.Add(wRow)
@@ -452,7 +452,7 @@ Public Class DataImportResourceHires
         Dim teacherFirstName As String = ""
         Dim teacherLastName As String = ""
 
-        Dim ErrorCount As Int32 = 0
+        Dim ErrorCount As Int32 = validationResult.InvalidData.Count
         Dim colCounter As Int32 = 0
 
         For Each importCol In validationResult.ValidHeaders
@@ -545,7 +545,7 @@ Public Class DataImportResourceHires
             validationResult.InvalidData.Add(String.Format("ERROR - column headers Teacher Title, Teacher FirstName, Teacher LastName, Resource Serial Number/RefID, Billing Type and Date Provided are Required.", wRow.Index + 1))
         End If
 
-        If ErrorCount = 0 Then
+        If validationResult.InvalidData.Count = ErrorCount Then
             validationData.ValidData.Add(wRow)
         Else
             validationData.InvalidData.Add(wRow)
@@ -662,7 +662,7 @@ Public Class DataImportResourceHires
         Dim payeraccountno As String = ""
         Dim schoolName As String = ""
 
-        Dim ErrorCount As Int32 = 0
+        Dim ErrorCount As Int32 = validationResult.InvalidData.Count
         Dim colCounter As Int32 = 0
 
         For Each importCol In validationResult.ValidHeaders
@@ -801,7 +801,7 @@ Public Class DataImportResourceHires
 
         End If
 
-        If ErrorCount = 0 Then
+        If validationResult.InvalidData.Count = ErrorCount Then
             validationData.ValidData.Add(wRow)
         Else
             validationData.InvalidData.Add(wRow)
@@ -1023,7 +1023,7 @@ Public Class DataImportResourceHires
         Dim refId As String = ""
         Dim groupName As String = ""
 
-        Dim ErrorCount As Int32 = 0
+        Dim ErrorCount As Int32 = validationResult.InvalidData.Count
         Dim colCounter As Int32 = 0
 
         For Each importCol In validationResult.ValidHeaders
@@ -1115,7 +1115,7 @@ Public Class DataImportResourceHires
 
         End If
 
-        If ErrorCount = 0 Then
+        If validationResult.InvalidData.Count = ErrorCount Then
             validationData.ValidData.Add(wRow)
         Else
             validationData.InvalidData.Add(wRow)
@@ -1240,7 +1240,7 @@ Public Class DataImportResourceHires
         Dim serialNo As String = ""
         Dim refId As String = ""
 
-        Dim ErrorCount As Int32 = 0
+        Dim ErrorCount As Int32 = validationResult.InvalidData.Count
         Dim colCounter As Int32 = 0
 
         For Each importCol In validationResult.ValidHeaders
@@ -1284,7 +1284,7 @@ Public Class DataImportResourceHires
                             ' gives 1 Jan 1900 plus 36524 days, which is 1 Jan 2000. A non-numeric
                             ' cell, or a result that cannot be turned back into a DateTime, goes
                             ' to the Catch and adds a row error. The date then stays Nothing.
-                            pupilDOBReal = Format(New DateTime(1900, 1, 1).AddDays(wRow.Cells(colCounter).Value - 2), "dd-MM-yyyy")
+                            pupilDOBReal = New DateTime(1900, 1, 1).AddDays(wRow.Cells(colCounter).Value - 2).Date
                         Catch ex As Exception
                             validationResult.InvalidData.Add(String.Format("ERROR - row {0} does not have a valid pupil date of birth, value is {1}, and this is required.", wRow.Index + 1, wRow.Cells(colCounter).Value))
                         End Try
@@ -1443,7 +1443,7 @@ Public Class DataImportResourceHires
             End If
         End If
 
-        If ErrorCount = 0 Then
+        If validationResult.InvalidData.Count = ErrorCount Then
             validationData.ValidData.Add(wRow)
         Else
             validationData.InvalidData.Add(wRow)
