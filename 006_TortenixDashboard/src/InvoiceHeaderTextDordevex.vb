@@ -36,6 +36,7 @@ Friend Class InvoiceHeaderTextDordevex
         Catch ex As Exception
             Debug.WriteLine(ex.Message)
             Stop
+            Throw
         End Try
     End Sub
 
