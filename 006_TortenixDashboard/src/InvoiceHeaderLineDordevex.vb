@@ -64,6 +64,7 @@ Friend Class InvoiceHeaderLineDordevex
         Catch ex As Exception
             Debug.WriteLine(ex.Message)
             Stop
+            Throw
         End Try
     End Sub
 
