@@ -133,6 +133,7 @@ Friend Class InvoiceLineDratevo
         Catch ex As Exception
             Debug.WriteLine(ex.Message)
             Stop
+            Throw
         End Try
     End Sub
 
