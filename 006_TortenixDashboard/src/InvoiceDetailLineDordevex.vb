@@ -27,6 +27,7 @@ Friend Class InvoiceDetailLineDordevex
         Catch ex As Exception
             Debug.WriteLine(ex.Message)
             Stop
+            Throw
         End Try
     End Sub
 
