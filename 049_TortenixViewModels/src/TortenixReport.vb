@@ -121,7 +121,7 @@ Public Class TortenixReport
                             SQLERR.Append("'")
                         Case DbType.Date, DbType.DateTime
                             SQLERR.Append("'")
-                            SQLERR.Append(String.Format("{0:dd-MMM-yy hh:mm}", Param.Value))
+                            SQLERR.Append(String.Format("{0:dd-MMM-yy HH:mm}", Param.Value))
                             SQLERR.Append("'")
                         Case Else
                             SQLERR.Append(Param.Value)
