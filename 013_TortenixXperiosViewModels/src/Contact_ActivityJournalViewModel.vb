@@ -2642,7 +2642,7 @@ Public Class Contact_ActivityJournalViewModel
             If EventDateTime = Nothing Then
                 Return ("No Events")
             Else
-                Return (String.Format("{0:dd-MMM-yy hh:mm} {1}", EventDateTime, StatusDsc))
+                Return (String.Format("{0:dd-MMM-yy HH:mm} {1}", EventDateTime, StatusDsc))
             End If
         End Get
     End Property
