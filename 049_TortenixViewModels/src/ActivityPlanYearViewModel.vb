@@ -2171,9 +2171,9 @@ Partial Public Class ActivityPlanYearViewModel
     Private m_ScheduledTime As Date = "01-Jan-1900 10:15"
     Public ReadOnly Property ScheduledTime_Formatted As String
         Get
-            ' This combines a 24-hour hour with the culture's AM/PM designator, for example 09:00
-            ' shows as "09:00 AM".
-            Return ScheduledTime.ToString("HH:mm tt")
+            ' A 12-hour hour with the culture's AM/PM designator, for example 14:30 shows as
+            ' "02:30 PM".
+            Return ScheduledTime.ToString("hh:mm tt")
         End Get
     End Property
 
