@@ -115,9 +115,9 @@ Partial Public Class ActivityPlanViewModel
                     ' converted to local time. DayNo follows DayOfWeek, where Sunday is 0.
                     DayName = Globalization.CultureInfo.CurrentCulture.DateTimeFormat.GetAbbreviatedDayName(Globalization.CultureInfo.CurrentCulture.Calendar.GetDayOfWeek(ActivityPlanDairySummaryModel.StartDateTime))
                     DayNo = CInt(ActivityPlanDairySummaryModel.StartDateTime.DayOfWeek)
-                    ' "HH" is the 24-hour clock and "tt" adds the AM/PM mark, so 14:30 shows as
-                    ' "14:30 PM".
-                    Time = ActivityPlanDairySummaryModel.StartDateTime.ToLocalTime.ToString("HH:mm tt")
+                    ' "hh" is the 12-hour clock and "tt" adds the AM/PM mark, so 14:30 shows as
+                    ' "02:30 PM".
+                    Time = ActivityPlanDairySummaryModel.StartDateTime.ToLocalTime.ToString("hh:mm tt")
                     Duration = CoreFunctions.MinutesAsHoursAndMinutes(ActivityPlanDairySummaryModel.Duration)
 
 
