@@ -167,7 +167,7 @@ Public Class EditDiaryInfoViewModel
                 Return ""
             Else
                 Dim ScheduledTimeLocal = ScheduledTime.Value.ToLocalTime
-                Return ScheduledTimeLocal.ToString("HH:mm tt")
+                Return ScheduledTimeLocal.ToString("hh:mm tt")
             End If
         End Get
     End Property
@@ -679,7 +679,7 @@ Public Class EditDiaryInfoViewModel
 
     Public ReadOnly Property MakeUpTime_Formatted As String
         Get
-            Return Me.MakeUpDateTime.ToString("HH:mm tt")
+            Return Me.MakeUpDateTime.ToString("hh:mm tt")
         End Get
     End Property
 
