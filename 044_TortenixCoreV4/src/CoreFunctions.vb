@@ -26,7 +26,7 @@ Public Class CoreFunctions
     ''' The connection name is passed by reference and copied back into the String, which is why the
     ''' caller pads it to its full length first.
     ''' </summary>
-    Private Declare Ansi Function InternetGetConnectedStateEx Lib "wininet.dll" Alias "InternetGetConnectedStateExA" (ByRef lpdwFlags As Integer, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszConnectionName As String, ByVal dwNameLen As Integer, ByVal dwReserved As Integer) As Long
+    Private Declare Ansi Function InternetGetConnectedStateEx Lib "wininet.dll" Alias "InternetGetConnectedStateExA" (ByRef lpdwFlags As Integer, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszConnectionName As String, ByVal dwNameLen As Integer, ByVal dwReserved As Integer) As Integer
 
     Private Declare Auto Function GetLongPathName Lib "kernel32.dll" Alias "GetLongPathName" (<MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszShortPath As String, ByVal lpszLongPath As System.Text.StringBuilder, ByVal cchBuffer As Int32) As Int32
     ''' <summary>
@@ -53,7 +53,7 @@ Public Class CoreFunctions
  (<MarshalAs(UnmanagedType.VBByRefStr)> ByVal path As String, ByVal attributes As Integer, ByRef info As SHFILEINFO, ByVal infoSize As Integer, ByVal flags As Integer) As IntPtr
 
     Public Shared Function IsRunningOnTortenixMachine() As Boolean
-        If Mid(My.Computer.Name.ToLower, 1, 7) = "tortenix" Then
+        If Mid(My.Computer.Name.ToLower, 1, 8) = "tortenix" Then
             Return True
         Else
             Return False
