@@ -584,7 +584,7 @@ Public Class frmSupportTicketView
                                 Case ".txt", ".log", ".sql", ".xml"
 
                                     attachmentType = enumAttachmentType.Text
-                                    Dim enc As New System.Text.UTF7Encoding
+                                    Dim enc As New System.Text.UTF8Encoding
                                     TextPrint = enc.GetString(dto.Attachment)
 
                                     'Get height of text area - this could possibly be more than the page so might 
