@@ -221,8 +221,10 @@ Partial Public Class frmActivity
 
                     ' Moving the binding position off the current lookup row and back makes bound
                     ' controls pick up the lookup values just assigned.
+                    Dim LKpos As Integer = Me.LKbm.Position
                     Me.LKbm.Position += 1
                     Me.LKbm.Position -= 1
+                    Me.LKbm.Position = LKpos
 
                 End If
 
