@@ -126,8 +126,10 @@ Public Class frmAllocHours
                 tmpLookup.AllocHoursPlanDsc = tblAllocHour.AllocHoursPlanDsc
 
                 'Tell the Display DataGrid which record to show.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
