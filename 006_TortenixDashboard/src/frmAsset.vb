@@ -117,8 +117,10 @@ Public Class frmAsset
                 tmpLookup.AssetDsc = tblAsset.AssetDsc
 
                 'Tell the Display DataGrid which record to show.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
