@@ -127,8 +127,10 @@ Public Class frmBank
                 tmpLookup.BankAccName = tblBank.BankAccName
                 tmpLookup.TelNo = tblBank.tblContact.LandLine1
                 tmpLookup.BankAcc = tblBank.BankAcc
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
             End If
 
             Using proxy As New Bank(Common.ConnectionKey)
