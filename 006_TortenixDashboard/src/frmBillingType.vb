@@ -128,8 +128,10 @@ Public Class frmBillingType
                 tmpLookup.ProvisionType = tblBillingType.ProvisionType
 
                 'Tell the Display DataGrid which record to show.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
