@@ -143,8 +143,10 @@ Public Class frmCentre
                 tmpLookup.TelNo = tblCentre.tblContactByCentreID.LandLine1
                 tmpLookup.AreaDsc = cbxArea.Text
                 tmpLookup.DepartmentDsc = cbxDepartment.Text
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
             End If
 
             Using proxy As New Centre(Common.ConnectionKey)
