@@ -119,8 +119,10 @@ Public Class frmCoachRoute
                 tmpLookup.CoachRouteDsc = tblCoachRoute.CoachRouteDsc
 
                 'Tell the Display DataGrid which record to show.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
