@@ -116,8 +116,10 @@ Public Class frmCourse
                 tmpLookup.AutoDiariseDefault = tblCourse.AutoDiariseDefault
 
                 'Tell the Display DataGrid which record to show.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
