@@ -136,8 +136,10 @@ Public Class frmCreditor
                 tmpLookup.County = tblCreditor.tblContact.County
                 tmpLookup.PostCode = tblCreditor.tblContact.PostCode
                 tmpLookup.TelNo = tblCreditor.tblContact.LandLine1
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
             End If
 
             Using proxy As New Creditor(Common.ConnectionKey)
