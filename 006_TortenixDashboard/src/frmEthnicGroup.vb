@@ -97,8 +97,10 @@ Public Class frmEthnicGroup
                     lEth.ID = tblEthnicGroup.EthnicGroup
                     lEth.RecordDsc = tblEthnicGroup.EthnicGroupDsc
 
+                    Dim LKpos As Integer = LKbm.Position
                     LKbm.Position += 1
                     LKbm.Position -= 1
+                    LKbm.Position = LKpos
                 End If
             End If
 
