@@ -91,8 +91,10 @@ Public Class frmExamBoard
                     lType.ID = tblExamBoard.ExamBoard
                     lType.ExamBoardName = tblExamBoard.ExamBoardName
 
+                    Dim LKpos As Integer = LKbm.Position
                     LKbm.Position += 1
                     LKbm.Position -= 1
+                    LKbm.Position = LKpos
                 End If
             End If
 
