@@ -99,10 +99,12 @@ Public Class frmFaculty
                 dtoRow.FacultyDsc = tblFaculty.FacultyDsc
 
                 'Update the BindingManagers
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 ' Stepping off the row and back makes controls bound to the list re-read the
                 ' edited values.
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
