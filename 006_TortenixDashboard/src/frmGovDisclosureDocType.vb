@@ -102,8 +102,10 @@ Public Class frmGovDisclosureDocType : Inherits frmRecordCardBase
                 LKR.GovDisclosureDocTypeName = tblGovDisclosureDocType.GovDisclosureDocTypeName
                 ' Moving the position away and back makes the binding manager raise its position
                 ' change, so views bound to the lookup pick up the edited row.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
             End If
 
             Using obj As New GovDisclosureDocType(Common.ConnectionKey)
