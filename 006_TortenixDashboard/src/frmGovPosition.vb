@@ -84,8 +84,10 @@ Public Class frmGovPosition
                 LookupRecord.GovPositionDsc = tblGovPosition.GovPositionDsc
                 ' Stepping Position forward and back makes bound controls read the edited row
                 ' again.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
             End If
             'Do the Function Update procedure Here
             Using o As New GovPosition(ConnectionKey)
