@@ -98,8 +98,10 @@ Public Class frmGovType
                     objDTO.GovTypeDsc = tblGovType.GovTypeDsc
                     ' Moving off the current row and back makes the on-screen list show the new
                     ' values.
+                    Dim LKpos As Integer = LKbm.Position
                     LKbm.Position += 1
                     LKbm.Position -= 1
+                    LKbm.Position = LKpos
                 End If
             End If
 
