@@ -237,8 +237,10 @@ Public Class frmGovernor
                 With Me.LKbm
                     ' Moving the binding manager off the current item and back makes the lookup
                     ' list redisplay the edited row.
+                    Dim LKpos As Integer = .Position
                     .Position += 1
                     .Position -= 1
+                    .Position = LKpos
                 End With
 
             End If
