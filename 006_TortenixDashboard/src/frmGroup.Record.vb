@@ -269,8 +269,10 @@ Partial Class frmGroup
                 End If
                 Row.ID = tblGroup.GroupId
                 Row.Name = tblGroup.tblContact.ContactName
+                Dim LKpos As Integer = Me.LKbm.Position
                 Me.LKbm.Position += 1
                 Me.LKbm.Position -= 1
+                Me.LKbm.Position = LKpos
             End If
 
             Me.Exists = True
