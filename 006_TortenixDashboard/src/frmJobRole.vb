@@ -79,8 +79,10 @@ Public Class frmJobRole
                 lookupTbl.JobRoleDsc = tblJobRole.JobRoleDsc
                 ' Moving off the current row and back makes the binding manager report a position
                 ' change, so bound controls reread the row.
+                Dim LKpos As Integer = Me.LKbm.Position
                 Me.LKbm.Position += 1
                 Me.LKbm.Position -= 1
+                Me.LKbm.Position = LKpos
             End If
             Using dal As New JobRole(ConnectionKey)
                 dal.UpdateJobRole(UpdateContext, tblJobRole)
