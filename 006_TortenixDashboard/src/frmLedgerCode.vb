@@ -118,8 +118,10 @@ Public Class frmLedgerCode
                 tmpLookup.ExternalSyncCode = tblLedgerCode.ExternalSyncCode
 
                 'Tell the Display DataGrid which record to show.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
