@@ -128,8 +128,10 @@ Public Class frmNTC
                 tmpLookup.Town = tblNTC.tblContact.Town
                 tmpLookup.County = tblNTC.tblContact.County
                 tmpLookup.PostCode = tblNTC.tblContact.PostCode
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
             End If
 
             Using proxy As New NTC(Common.ConnectionKey)
