@@ -128,8 +128,10 @@ Public Class frmNTD
                 tmpLookup.Town = tblNTD.tblContact.Town
                 tmpLookup.County = tblNTD.tblContact.County
                 tmpLookup.PostCode = tblNTD.tblContact.PostCode
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
             End If
 
             Using proxy As New NTD(Common.ConnectionKey)
