@@ -197,8 +197,10 @@ Public Class frmOpportunity
                 tmpLookup.DepartmentDsc = cbxDepartment.Text
 
                 'Tell the Display DataGrid which record to show.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
