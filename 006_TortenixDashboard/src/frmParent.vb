@@ -305,8 +305,10 @@ Partial Public Class frmParent
 
                     ' Moving the current position away and back makes views bound through LKbm
                     ' re-read the lookup item just edited.
+                    Dim LKpos As Integer = Me.LKbm.Position
                     Me.LKbm.Position += 1
                     Me.LKbm.Position -= 1
+                    Me.LKbm.Position = LKpos
                 End If
 
             End If
