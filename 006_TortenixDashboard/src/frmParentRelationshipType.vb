@@ -125,8 +125,10 @@ Public Class frmParentRelationshipType
 
                     ' Stepping the position off and back makes the lookup re-read the current row,
                     ' so the edited values show in the list.
+                    Dim LKpos As Integer = LKbm.Position
                     LKbm.Position += 1
                     LKbm.Position -= 1
+                    LKbm.Position = LKpos
 
                 End If
             End If
