@@ -93,8 +93,10 @@ Public Class frmPayScale
                 Entry.PayScaleDsc = tblPayScale.PayScaleDsc
                 ' Stepping the position away and back raises position-change notifications, so
                 ' views bound to LKbm pick up the edited Entry.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
             Using Mgr As New PayScale(CoreV4.Common.ConnectionKey)
