@@ -95,8 +95,10 @@ Public Class frmProduct
                 oLookup.ProductDsc = tblProduct.ProductDsc
                 ' The two steps cancel out and leave Position on the edited row; keep them
                 ' together as a pair.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
