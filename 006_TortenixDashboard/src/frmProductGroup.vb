@@ -80,8 +80,10 @@ Public Class frmProductGroup
                 lookupTbl.ProductGroupDsc = tblProductGroup.ProductGroupDsc
                 ' Moving off the current row and back makes the binding manager report a position
                 ' change, so bound controls reread the edited row.
+                Dim LKpos As Integer = Me.LKbm.Position
                 Me.LKbm.Position += 1
                 Me.LKbm.Position -= 1
+                Me.LKbm.Position = LKpos
             End If
             Using dal As New Product(ConnectionKey)
                 dal.UpdateProductGroup(UpdateContext, tblProductGroup)
