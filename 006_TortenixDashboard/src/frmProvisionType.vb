@@ -177,8 +177,10 @@ Public Class frmProvisionType
           activeRecord.ProvisionTypeDsc = tblProvisionType.ProvisionTypeDsc
           ' Moving the position away and back makes controls bound to the lookup list re-read the
           ' edited record.
+          Dim LKpos As Integer = Me.LKbm.Position
           Me.LKbm.Position += 1
           Me.LKbm.Position -= 1
+          Me.LKbm.Position = LKpos
         End If
       End If
 
