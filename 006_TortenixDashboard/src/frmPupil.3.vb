@@ -94,8 +94,10 @@ Partial Public Class frmPupil
                             PDTO.ParentHomeTelNo = tblPupil.tblContact.LandLine1
                             ' Moving the position away and back makes the bindings re-read the
                             ' current row, so the lookup shows the new values.
+                            Dim LKpos As Integer = LKbm.Position
                             LKbm.Position += 1
                             LKbm.Position -= 1
+                            LKbm.Position = LKpos
                         End If
                     End If
 
