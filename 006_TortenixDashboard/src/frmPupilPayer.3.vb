@@ -93,8 +93,10 @@ Partial Public Class frmPupilPayer
                     dtoDebtor.TelNo = tblDebtor.tblContactByDebtor.LandLine1
                     ' Moving the position off the current row and back makes controls bound to it
                     ' re-read the values just copied into the lookup row.
+                    Dim LKpos As Integer = LKbm.Position
                     LKbm.Position += 1
                     LKbm.Position -= 1
+                    LKbm.Position = LKpos
                 End If
             End If
 
