@@ -121,8 +121,10 @@ Public Class frmRepairer
 
                 tmpLookup.ID = tblRepairer.RepairerID
                 tmpLookup.ContactName = tblRepairer.tblContact.ContactName
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
             End If
 
             Using proxy As New ResourceRepairs(Common.ConnectionKey)
