@@ -132,8 +132,10 @@ Public Class frmReportComment
                 tmpLookup.RecordDsc = tblReportComment.CommentText
 
                 'Tell the Display DataGrid which record to show.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
