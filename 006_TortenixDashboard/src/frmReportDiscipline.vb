@@ -114,8 +114,10 @@ Public Class frmReportDiscipline
                 tmpLookup.DisciplineDsc = tblReportDiscipline.DisciplineDsc
 
                 'Tell the Display DataGrid which record to show.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
