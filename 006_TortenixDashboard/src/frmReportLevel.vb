@@ -117,8 +117,10 @@ Public Class frmReportLevel
                 tmpLookup.Colour = tblReportLevel.Colour
 
                 'Tell the Display DataGrid which record to show.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
