@@ -131,8 +131,10 @@ Public Class frmReportTechnique
                 tmpLookup.CategoryDsc = cbxReportTechniqueCategory.Text
 
                 'Tell the Display DataGrid which record to show.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
