@@ -113,8 +113,10 @@ Public Class frmReportTechniqueCategory
                 tmpLookup.CategoryDsc = tblReportTechniqueCategory.CategoryDsc
 
                 'Tell the Display DataGrid which record to show.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
