@@ -451,8 +451,10 @@ Partial Public Class frmResource
                     LookupDTO.SchoolPupilHirePupilName = HE.PupilName
                 End If
 
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
             End If
 
             Modified = False
