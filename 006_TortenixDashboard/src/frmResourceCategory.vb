@@ -147,8 +147,10 @@ Public Class frmResourceCategory
 
                 ' Moving the position away and back raises a position change, so controls bound to
                 ' the lookup list show the edited description.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
