@@ -178,8 +178,10 @@ Public Class frmResourceGroup
                 dto.ResourceCategoryDsc = cbxResourceCategory.Text
                 ' Moving the position away and back makes the lookup list re-read the current
                 ' item, so the edited description and category show without a reload.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
             End If
 
             Using DAL As New ResourceGroup(CoreV4.Common.ConnectionKey)
