@@ -113,8 +113,10 @@ Public Class frmResourceLocation
                 Lookup.ResourceLocationDsc = tblResourceLocation.ResourceLocationDsc
 
                 ' Moving away and back makes bound controls re-read the changed lookup row.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
