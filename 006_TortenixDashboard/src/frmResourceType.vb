@@ -146,8 +146,10 @@ Public Class frmResourceType
 
                     ' Moving the position forward and back makes the lookup list show the new
                     ' values of r. Both steps are needed, or the position ends up one row away.
+                    Dim LKpos As Integer = LKbm.Position
                     LKbm.Position += 1
                     LKbm.Position -= 1
+                    LKbm.Position = LKpos
                 End If
             End If
 
