@@ -171,8 +171,10 @@ Partial Public Class frmSchool
                 dtoSchool.PostCode = tblSchool.tblContactBySchoolID.PostCode
                 dtoSchool.TelNo = tblSchool.tblContactBySchoolID.LandLine1
                 dtoSchool.Email = tblSchool.tblContactBySchoolID.Email
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
             End If
 
             Using ls As New School(Common.ConnectionKey)
