@@ -119,7 +119,8 @@ Public Class frmSchoolType
 
                 ' Moving the position forward and back makes the bound grid redisplay the edited
                 ' values.
-                LKbm.Position += 1 : LKbm.Position -= 1
+                Dim LKpos As Integer = LKbm.Position
+                LKbm.Position += 1 : LKbm.Position -= 1 : LKbm.Position = LKpos
             End If
 
             Using ein As New SchoolType(CoreV4.Common.ConnectionKey)
