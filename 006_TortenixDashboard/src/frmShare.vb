@@ -146,10 +146,12 @@ Public Class frmShare
                 tmpShareLookup.ShareDsc = tblShare.ShareDsc
 
                 'Tell the Display DataGrid which record to show.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 ' Stepping away and back makes the bound grid redisplay the current row with
                 ' its new values.
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
