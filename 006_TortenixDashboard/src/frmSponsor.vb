@@ -110,8 +110,10 @@ Public Class frmSponsor
                     ' Moving the position off the row and back makes the binding manager report
                     ' the current row again, so anything bound to the lookup shows the new ID and
                     ' description.
+                    Dim LKpos As Integer = LKbm.Position
                     LKbm.Position += 1
                     LKbm.Position -= 1
+                    LKbm.Position = LKpos
 
                 End If
             End If
