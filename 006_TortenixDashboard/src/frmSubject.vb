@@ -125,8 +125,10 @@ Public Class frmSubject
                     lkSubject.SubjectDsc = tblSubject.SubjectDsc
 
                     ' reposition the fact that adding a new record moves onto the next record (as is the behaviour)
+                    Dim LKpos As Integer = LKbm.Position
                     LKbm.Position += 1
                     LKbm.Position -= 1
+                    LKbm.Position = LKpos
 
                 End If
             End If
