@@ -149,8 +149,10 @@ Partial Public Class frmSubscription
                 End If
                 Row.ID = tblSubscription.SubscriptionId
                 Row.Name = tblSubscription.Name
+                Dim LKpos As Integer = Me.LKbm.Position
                 Me.LKbm.Position += 1
                 Me.LKbm.Position -= 1
+                Me.LKbm.Position = LKpos
             End If
             Me.Exists = True
             Modified = False
