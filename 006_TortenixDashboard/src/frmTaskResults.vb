@@ -121,8 +121,10 @@ Public Class frmTaskResults
                 tmpLookup.ColourHex = tblTaskResult.ColourHex
 
                 'Tell the Display DataGrid which record to show.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
