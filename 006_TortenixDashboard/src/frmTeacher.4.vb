@@ -496,8 +496,10 @@ Partial Public Class frmTeacher
                     t.County = tblTeacher.tblContact.County
                     t.PostCode = tblTeacher.tblContact.PostCode
                     t.Mobile1 = tblTeacher.tblContact.Mobile1
+                    Dim LKpos As Integer = LKbm.Position
                     LKbm.Position += 1
                     LKbm.Position -= 1
+                    LKbm.Position = LKpos
 
                 End If
             End If
