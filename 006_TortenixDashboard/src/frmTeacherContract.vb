@@ -120,8 +120,10 @@ Public Class frmTeacherContract
                 tmpLookup.TeacherContractDsc = tblTeacherContract.TeacherContractDsc
 
                 'Tell the Display DataGrid which record to show.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
