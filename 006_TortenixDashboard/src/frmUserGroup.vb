@@ -112,8 +112,10 @@ Public Class frmUserGroup
                 '        Adding a new record to a bindingsourc when the bindingsouce is bound to an 
                 '        underling bindings source, and neither is bound to a grid, seems to cause this
                 '        issue.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
             End If
 
             Using _Usergroup As UserGroup = New UserGroup(Common.ConnectionKey)
