@@ -115,8 +115,10 @@ Public Class frmVATCode
                 tmpLookup.VatRate = tblVATCode.VATRate
 
                 'Tell the Display DataGrid which record to show.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position += 1
                 LKbm.Position -= 1
+                LKbm.Position = LKpos
 
             End If
 
