@@ -62,12 +62,12 @@ Public Class frmEnterManualCreditLineSubmission
 
         tblParameterFinance = ParameterFinance.tblParameterFinance(ConnectionKey)
 
-        ' This replaces the designer mask with four whole digits and two decimals, so 1234.56 fits
-        ' and 12345.00 does not. A minus sign is accepted only when negative postings are allowed.
+        ' This replaces the designer mask with six whole digits and two decimals, as the credit line
+        ' form allows. A minus sign is accepted only when negative postings are allowed.
         If tblParameterFinance.AllowNegativePostings Then
-            txtLineValue.MaskInput = "{currency:-4.2}"
+            txtLineValue.MaskInput = "{currency:-6.2}"
         Else
-            txtLineValue.MaskInput = "{currency:4.2}"
+            txtLineValue.MaskInput = "{currency:6.2}"
         End If
 
         tblParameterFinance = Nothing
