@@ -487,13 +487,14 @@ Partial Public Class frmUser
 #Region "btnPhoto_Click"
 
     Private Sub btnPhoto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPhoto.Click
-        Dim f As New frmGetImage(False)
-        Dim dr As System.Windows.Forms.DialogResult
-        dr = f.Display(Me.txtUserName.Text, Me.pbxPhoto.Image)
-        If dr = System.Windows.Forms.DialogResult.OK Then
-            Me.pbxPhoto.Image = f.GetImage
-            Modified = True
-        End If
+        Using f As New frmGetImage(False)
+            Dim dr As System.Windows.Forms.DialogResult
+            dr = f.Display(Me.txtUserName.Text, Me.pbxPhoto.Image)
+            If dr = System.Windows.Forms.DialogResult.OK Then
+                Me.pbxPhoto.Image = f.GetImage
+                Modified = True
+            End If
+        End Using
     End Sub
 #End Region
 
