@@ -473,15 +473,16 @@ Partial Public Class frmTeacher
     End Sub
 
     Private Sub btnPhoto_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles btnPhoto.Click
-        Dim frmGetImage As New frmGetImage(False)
-        Dim dr As System.Windows.Forms.DialogResult = frmGetImage.Display(Me.txtTeacherName.Text, Me.pbxPhoto.Image)
-        ' If the dialog is cancelled, the current photo stays and the record is not marked
-        ' modified.
-        If dr <> Windows.Forms.DialogResult.OK Then
-            Exit Sub
-        End If
-        Me.pbxPhoto.Image = frmGetImage.GetImage()
-        Me.Modified = True
+        Using frmGetImage As New frmGetImage(False)
+            Dim dr As System.Windows.Forms.DialogResult = frmGetImage.Display(Me.txtTeacherName.Text, Me.pbxPhoto.Image)
+            ' If the dialog is cancelled, the current photo stays and the record is not marked
+            ' modified.
+            If dr <> Windows.Forms.DialogResult.OK Then
+                Exit Sub
+            End If
+            Me.pbxPhoto.Image = frmGetImage.GetImage()
+            Me.Modified = True
+        End Using
     End Sub
 
     ''' <summary>
