@@ -107,11 +107,12 @@ Partial Public Class frmPupil
     End Sub
 
     Private Sub btnPhoto_Click(sender As Object, e As EventArgs) Handles btnPhoto.Click
-        Dim dg As New frmGetImage(False)
-        ' On cancel the current photo is kept.
-        If dg.Display(txtPupilName.FirstName & " " & txtPupilName.LastName, pbxPhoto.Image) <> Windows.Forms.DialogResult.OK Then Exit Sub
-        pbxPhoto.Image = dg.GetImage()
-        Modified = True
+        Using dg As New frmGetImage(False)
+            ' On cancel the current photo is kept.
+            If dg.Display(txtPupilName.FirstName & " " & txtPupilName.LastName, pbxPhoto.Image) <> Windows.Forms.DialogResult.OK Then Exit Sub
+            pbxPhoto.Image = dg.GetImage()
+            Modified = True
+        End Using
     End Sub
 
     Private Sub btnDeletePhoto_Click(sender As Object, e As EventArgs) Handles btnDeletePhoto.Click
