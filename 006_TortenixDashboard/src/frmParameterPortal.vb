@@ -57,12 +57,13 @@ Partial Public Class frmParameterPortal
     ''' clears it; either change marks the parameters modified.
     ''' </summary>
     Private Sub btnHeaderLogo_Click(sender As Object, e As EventArgs) Handles btnHeaderLogo.Click
-        Dim dg As New frmGetImage(False)
-        Dim result As DialogResult = dg.Display("Header Logo", pbxHeaderLogo.Image)
-        ' On cancel the current logo is kept.
-        If result <> Windows.Forms.DialogResult.OK Then Exit Sub
-        pbxHeaderLogo.Image = dg.GetImage()
-        Modified = True
+        Using dg As New frmGetImage(False)
+            Dim result As DialogResult = dg.Display("Header Logo", pbxHeaderLogo.Image)
+            ' On cancel the current logo is kept.
+            If result <> Windows.Forms.DialogResult.OK Then Exit Sub
+            pbxHeaderLogo.Image = dg.GetImage()
+            Modified = True
+        End Using
     End Sub
 
     Private Sub btnDeleteHeaderLogo_Click(sender As Object, e As EventArgs) Handles btnDeleteHeaderLogo.Click
@@ -71,11 +72,12 @@ Partial Public Class frmParameterPortal
     End Sub
 
     Private Sub btnFooterLogo_Click(sender As Object, e As EventArgs) Handles btnFooterLogo.Click
-        Dim dg As New frmGetImage(False)
-        Dim result As DialogResult = dg.Display("Footer Logo", pbxFooterLogo.Image)
-        If result <> Windows.Forms.DialogResult.OK Then Exit Sub
-        pbxFooterLogo.Image = dg.GetImage()
-        Modified = True
+        Using dg As New frmGetImage(False)
+            Dim result As DialogResult = dg.Display("Footer Logo", pbxFooterLogo.Image)
+            If result <> Windows.Forms.DialogResult.OK Then Exit Sub
+            pbxFooterLogo.Image = dg.GetImage()
+            Modified = True
+        End Using
     End Sub
 
     Private Sub btnDeleteFooterLogo_Click(sender As Object, e As EventArgs) Handles btnDeleteFooterLogo.Click
