@@ -201,12 +201,13 @@ Partial Public Class frmEvent
     End Sub
 
     Private Sub btnAddImage_Click(sender As Object, e As EventArgs) Handles btnAddImage.Click
-        Dim dg As New frmGetImage(False)
-        ' On cancel the current image is kept.
-        If dg.Display(txtEventTitle.Text, pbxImage.Image) <> Windows.Forms.DialogResult.OK Then Exit Sub
-        pbxImage.Image = dg.GetImage()
-        m_EventImageHasChanged = True
-        Modified = True
+        Using dg As New frmGetImage(False)
+            ' On cancel the current image is kept.
+            If dg.Display(txtEventTitle.Text, pbxImage.Image) <> Windows.Forms.DialogResult.OK Then Exit Sub
+            pbxImage.Image = dg.GetImage()
+            m_EventImageHasChanged = True
+            Modified = True
+        End Using
     End Sub
 
     Private Sub btnDeleteImage_Click(sender As Object, e As EventArgs) Handles btnDeleteImage.Click
@@ -216,11 +217,12 @@ Partial Public Class frmEvent
     End Sub
 
     Private Sub btnPartner1AddImage_Click(sender As Object, e As EventArgs) Handles btnPartner1AddImage.Click
-        Dim dg As New frmGetImage(False)
-        If dg.Display(txtPartner1Dsc.Text, pbxPartner1.Image) <> Windows.Forms.DialogResult.OK Then Exit Sub
-        pbxPartner1.Image = dg.GetImage()
-        m_Partner1ImageHasChanged = True
-        Modified = True
+        Using dg As New frmGetImage(False)
+            If dg.Display(txtPartner1Dsc.Text, pbxPartner1.Image) <> Windows.Forms.DialogResult.OK Then Exit Sub
+            pbxPartner1.Image = dg.GetImage()
+            m_Partner1ImageHasChanged = True
+            Modified = True
+        End Using
     End Sub
 
     Private Sub btnPartner1DeleteImage_Click(sender As Object, e As EventArgs) Handles btnPartner1DeleteImage.Click
@@ -230,11 +232,12 @@ Partial Public Class frmEvent
     End Sub
 
     Private Sub btnPartner2AddImage_Click(sender As Object, e As EventArgs) Handles btnPartner2AddImage.Click
-        Dim dg As New frmGetImage(False)
-        If dg.Display(txtPartner2Dsc.Text, pbxPartner2.Image) <> Windows.Forms.DialogResult.OK Then Exit Sub
-        pbxPartner2.Image = dg.GetImage()
-        m_Partner2ImageHasChanged = True
-        Modified = True
+        Using dg As New frmGetImage(False)
+            If dg.Display(txtPartner2Dsc.Text, pbxPartner2.Image) <> Windows.Forms.DialogResult.OK Then Exit Sub
+            pbxPartner2.Image = dg.GetImage()
+            m_Partner2ImageHasChanged = True
+            Modified = True
+        End Using
     End Sub
 
     Private Sub btnPartner2DeleteImage_Click(sender As Object, e As EventArgs) Handles btnPartner2DeleteImage.Click
