@@ -186,6 +186,7 @@ Public Class frmEmployee
                     ' bound to the lookup list.
                     Dim lookupPosition As Integer = LKbm.Position
                     LKbm.Position += 1
+                    LKbm.Position -= 1
                     LKbm.Position = lookupPosition
                 End If
             End If
