@@ -226,7 +226,7 @@ Public Class UserRightViewModelCollection
 
   Public Async Function GetItemAsync(ByVal ID As Guid) As Task(Of Core.ServerReplyContext)
 
-    Dim DataProxy As New DataProxy.UserRightProxy(Me.UseMaster)
+    Using DataProxy As New DataProxy.UserRightProxy(Me.UseMaster)
 
     Dim ServerReply = Await DataProxy.GetUserRightModelAsync(ID)
 
@@ -255,6 +255,8 @@ Public Class UserRightViewModelCollection
 
     Return ServerReply
 
+    End Using
+
   End Function
   Public Async Function GetListAsync(ByVal Offset As Integer, ByVal Take As Integer) As Task(Of Core.ServerReplyContext)
 
@@ -272,7 +274,7 @@ Public Class UserRightViewModelCollection
   End Function
   Public Async Function GetItemsByUserIDAsync(ByVal UserID As Guid, Optional ByVal ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of UserRightModel))
 
-    Dim DataProxy As New DataProxy.UserRightProxy(Me.UseMaster)
+    Using DataProxy As New DataProxy.UserRightProxy(Me.UseMaster)
 
     Dim ServerReply = Await DataProxy.GetUserRightModelListByUserIDAsync(UserID)
 
@@ -286,10 +288,12 @@ Public Class UserRightViewModelCollection
 
     Return ServerReply
 
+    End Using
+
   End Function
   Public Async Function GetItemsByUserGroupAsync(ByVal UserGroup As Guid, Optional ByVal ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of UserRightModel))
 
-    Dim DataProxy As New DataProxy.UserRightProxy(Me.UseMaster)
+    Using DataProxy As New DataProxy.UserRightProxy(Me.UseMaster)
 
     Dim ServerReply = Await DataProxy.GetUserRightModelListByUserGroupAsync(UserGroup)
 
@@ -300,6 +304,8 @@ Public Class UserRightViewModelCollection
     End If
 
     Return ServerReply
+
+    End Using
 
   End Function
 
@@ -340,7 +346,7 @@ Public Class UserRightViewModelCollection
 
     ' Each selected group takes one row, and UpdateStages rises once per group rather than once
     ' per call.
-    For Each child In Me.AvailableUserGroupLK.Where(Function(x) x.IsSelected = True)
+    For Each child In Me.AvailableUserGroupLK.Where(Function(x) x.IsSelected = True AndAlso Not Me.VmList.Any(Function(g) g.ObjectState <> Core.DataEnums.ObjectStateEnum.Deleted AndAlso g.UserGroup = x.ID))
 
       Dim usergroupchild = child
 
@@ -376,7 +382,7 @@ Public Class UserRightViewModelCollection
   End Sub
   Public Async Function LoadUserRightByUserIDAsync(ByVal UserID As Guid) As Task(Of Core.ServerReplyContext)
 
-    Dim DataProxy As New DataProxy.UserRightProxy()
+    Using DataProxy As New DataProxy.UserRightProxy()
 
     Dim ServerReply = Await DataProxy.UserRightLookupAsync(String.Concat("tblUserRight.UserID ='", UserID.ToString, "'"))
 
@@ -392,6 +398,8 @@ Public Class UserRightViewModelCollection
     Me.RefreshCollectionList(Core.DataEnums.SetCurrentRecordEnum.First)
 
     Return ServerReply
+
+    End Using
 
   End Function
 
@@ -511,7 +519,7 @@ Public Class UserRightViewModelCollection
 
     Dim ServerReply As New Core.ServerReplyContext
 
-    Dim DataProxy As New DataProxy.UserRightProxy(Me.UseMaster)
+    Using DataProxy As New DataProxy.UserRightProxy(Me.UseMaster)
 
     Dim NewModelListToSync As New List(Of UserRightModel)
     Dim DeletedModelListToSync As New List(Of Guid)
@@ -643,6 +651,8 @@ Public Class UserRightViewModelCollection
     Next
 
     Return ServerReply
+
+    End Using
 
   End Function
 
