@@ -921,7 +921,12 @@ Partial Public Class UserViewModel
     Public Overrides Function GetDisplayName() As String
         ' First and last name joined by one space: "Ann" and "Lee" give "Ann Lee"; with only
         ' "Ann" the result is "Ann " with a trailing space.
-        Return Me.ContactViewModel.FirstName + " " + Me.ContactViewModel.LastName
+        ' With neither name the result is "".
+        Dim _Name As String = Me.ContactViewModel.FirstName + " " + Me.ContactViewModel.LastName
+        If _Name = " " Then
+            Return ""
+        End If
+        Return _Name
     End Function
 
     Public Overrides Function UserCodeCheckVisibility(ByVal PropertyName As String) As TortenixCoreEnums.CheckVisibilityEnum
