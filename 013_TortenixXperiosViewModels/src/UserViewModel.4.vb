@@ -30,9 +30,7 @@ Partial Public Class UserViewModel
 
         Call BeforeGetItem()
 
-        Dim SR As UserProxy
-
-        SR = New UserProxy(UseMaster, False)
+        Using SR As New UserProxy(UseMaster, False)
 
         Dim oSR As ServerModelReplyContext(Of UserModel) = Await SR.GetUserModelAsync(Me.ID, Me.IncludeDependantsMask, IncludeContact)
 
@@ -57,6 +55,7 @@ Partial Public Class UserViewModel
         End If
 
         Return oSR.ToServerReplyContext
+        End Using
     End Function
 
     Public Overrides Async Function GetLookupItemAsync() As Task(Of ServerReplyContext)
