@@ -133,8 +133,12 @@ Partial Public Class UserViewModel
                                                                                                                       CommunicationInfoModel.CommunicationLinkTypeEnum.UserInvite,
                                                                                                                       ID)
 
-        RootViewModel.Modified = True
-        ZendevioStatus = XperiosLanguage.GetLanguageString("InvitationSent", "An invitation is ready to send to this user")
+        If Not SendReply.Success Then
+          DisplayErrorMessage($"SendAsync Invitation", SendReply.ErrorContext)
+        Else
+          RootViewModel.Modified = True
+          ZendevioStatus = XperiosLanguage.GetLanguageString("InvitationSent", "An invitation is ready to send to this user")
+        End If
 
       End If
 
