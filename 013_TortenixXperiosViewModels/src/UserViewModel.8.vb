@@ -75,11 +75,11 @@ Partial Public Class UserViewModel
                  End If
                End If
              Else
-               ' These flags are assigned, not combined, so the last group with a row for this
-               ' key decides them.
-               groupRightNode.ReadAccess = userGroupRight.ReadAccess
-               groupRightNode.WriteAccess = userGroupRight.WriteAccess
-               groupRightNode.ExecuteAccess = userGroupRight.ExecuteAccess
+               ' These flags are combined across groups, so a right granted by any group with a
+               ' row for this key is kept.
+               groupRightNode.ReadAccess = groupRightNode.ReadAccess OrElse userGroupRight.ReadAccess
+               groupRightNode.WriteAccess = groupRightNode.WriteAccess OrElse userGroupRight.WriteAccess
+               groupRightNode.ExecuteAccess = groupRightNode.ExecuteAccess OrElse userGroupRight.ExecuteAccess
              End If
 
              For Each subMenu In mainMenu.ChildItems.OrderBy(Function(x) x.ItemPosition).ThenBy(Function(x) x.ItemName)
@@ -106,9 +106,9 @@ Partial Public Class UserViewModel
                    End If
                  End If
                Else
-                 userSubGroupRightNode.ReadAccess = userSubGroupRight.ReadAccess
-                 userSubGroupRightNode.WriteAccess = userSubGroupRight.WriteAccess
-                 userSubGroupRightNode.ExecuteAccess = userSubGroupRight.ExecuteAccess
+                 userSubGroupRightNode.ReadAccess = userSubGroupRightNode.ReadAccess OrElse userSubGroupRight.ReadAccess
+                 userSubGroupRightNode.WriteAccess = userSubGroupRightNode.WriteAccess OrElse userSubGroupRight.WriteAccess
+                 userSubGroupRightNode.ExecuteAccess = userSubGroupRightNode.ExecuteAccess OrElse userSubGroupRight.ExecuteAccess
                End If
 
                For Each subsubMenu In subMenu.ChildItems.OrderBy(Function(x) x.ItemPosition).ThenBy(Function(x) x.ItemName)
@@ -134,9 +134,9 @@ Partial Public Class UserViewModel
                      End If
                    End If
                  Else
-                   userSubSubGroupRightNode.ReadAccess = userSubSubGroupRight.ReadAccess
-                   userSubSubGroupRightNode.WriteAccess = userSubSubGroupRight.WriteAccess
-                   userSubSubGroupRightNode.ExecuteAccess = userSubSubGroupRight.ExecuteAccess
+                   userSubSubGroupRightNode.ReadAccess = userSubSubGroupRightNode.ReadAccess OrElse userSubSubGroupRight.ReadAccess
+                   userSubSubGroupRightNode.WriteAccess = userSubSubGroupRightNode.WriteAccess OrElse userSubSubGroupRight.WriteAccess
+                   userSubSubGroupRightNode.ExecuteAccess = userSubSubGroupRightNode.ExecuteAccess OrElse userSubSubGroupRight.ExecuteAccess
                  End If
                  ' A leaf is kept only if it grants some right. The Contains check stops a second
                  ' group from adding the same node twice.
