@@ -669,7 +669,7 @@ Partial Public Class UserViewModel
         Get
             ' With no matching key, including when DefaultSendEmail is Nothing, FirstOrDefault
             ' yields the default pair: the enum's zero key and Nothing text.
-            Return DefaultSendEmailEnums.Where(Function(x) x.Key = DefaultSendEmail).FirstOrDefault
+            Return DefaultSendEmailEnums.Where(Function(x) DefaultSendEmail.HasValue AndAlso x.Key = DefaultSendEmail.Value).FirstOrDefault
         End Get
     End Property
     ''' <summary>
