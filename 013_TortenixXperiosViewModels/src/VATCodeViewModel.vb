@@ -477,7 +477,8 @@ Public Class VATCodeViewModel
         '' Load Lookups
         Me.LookupsLoaded = Await LoadLookupsAsync()
         Me.BeforeGetItem()
-        Dim _Res = Await (New DataProxy.VATCodeProxy(UseMaster, False)).GetVATCodeModelAsync(ID)
+        Using _VATCodeProxy = New DataProxy.VATCodeProxy(UseMaster, False)
+        Dim _Res = Await _VATCodeProxy.GetVATCodeModelAsync(ID)
         If (_Res.Success) Then
             ' The server can report success with no model. That case is turned into a failure
             ' with a not-found error, and ItemModel keeps its previous value.
@@ -499,6 +500,7 @@ Public Class VATCodeViewModel
             Modified = False
         End If
         Return _Res.ToServerReplyContext
+        End Using
     End Function
 
     ''' <summary>
@@ -535,9 +537,10 @@ Public Class VATCodeViewModel
     Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
         Dim Res As ServerReplyContext = Await BeforeUpdateProcessUserCodeAsync()
         If (Res.Success) Then
-            Dim VATCodeProxy As New DataProxy.VATCodeProxy(UseMaster, False)
+            Using VATCodeProxy As New DataProxy.VATCodeProxy(UseMaster, False)
             If (ItemModel.IsAddedOrModifiedOrDeleted) Then
                 Res = Await BeforeUpdateUserCodeAsync()
+                If Not (Res.Success) Then GoTo EndSave
                 ' UpdateStages counts the stages of the save, and UpdateProgress advances once
                 ' the server update returns, whether or not it succeeded.
                 UpdateStages += 1
@@ -567,6 +570,7 @@ Public Class VATCodeViewModel
                 ' of ItemModel, so it is called before AcceptAllChanges.
                 ItemModel.AcceptAllChanges()
             End If
+            End Using
 EndSave:
             If Res.Success Then Res = Await AfterUpdateProcessUserCodeAsync()
         End If
@@ -615,7 +619,7 @@ EndSave:
                     ' filtered list is then empty, the current selection is cleared; otherwise
                     ' the selection index is set to -1.
                     VMLK = LKVATCodeViewModelCollection.VMLK.Where(Function(VM) VM.ID = VATCode).FirstOrDefault
-                    Dim _LKVATCode As LKVATCodeModel = VMLK.LKVATCodeModel
+                    Dim _LKVATCode As LKVATCodeModel = If(VMLK Is Nothing, Nothing, VMLK.LKVATCodeModel)
                     LKVATCodeViewModelCollection.VMLK.Remove(VMLK)
                     If (LKVATCodeViewModelCollection.VMFilteredLK.Count = 0) Then
                         Await LKVATCodeViewModelCollection.SetCurrentLKViewModelAsync(Nothing)
