@@ -60,8 +60,13 @@ Partial Public Class ActivityPlanViewModelCollection
 
     Dim svr As ServerLKModelListReplyContext(Of LKActivityPlanModel)
 
-    svr = Await New ActivityPlanProxy().ActivityPlanLookupByVenueIDAsync(VenueID)
-    If Not svr.Success Then Return svr.ToServerReplyContext
+    Using proxy As New ActivityPlanProxy
+      svr = Await proxy.ActivityPlanLookupByVenueIDAsync(VenueID)
+    End Using
+    If Not svr.Success Then
+      Me.ActivityPlansLoading = False
+      Return svr.ToServerReplyContext
+    End If
 
     For Each model As LKActivityPlanModel In svr.ModelList
       ' Reuses a matching item so a plan already in the list is not added twice.
@@ -74,6 +79,10 @@ Partial Public Class ActivityPlanViewModelCollection
       End If
 
       Dim ctx As Core.ServerReplyContext = Await vm.LoadActivityPlanSummaryAsync
+      If Not ctx.Success Then
+        Me.ActivityPlansLoading = False
+        Return ctx
+      End If
 
     Next
 
@@ -93,8 +102,13 @@ Partial Public Class ActivityPlanViewModelCollection
 
     Dim svr As ServerLKModelListReplyContext(Of LKActivityPlanModel)
 
-    svr = Await New ActivityPlanProxy().ActivityPlanLookupByVenueIDAsync(VenueID)
-    If Not svr.Success Then Return svr.ToServerReplyContext
+    Using proxy As New ActivityPlanProxy
+      svr = Await proxy.ActivityPlanLookupByVenueIDAsync(VenueID)
+    End Using
+    If Not svr.Success Then
+      Me.ActivityPlansLoading = False
+      Return svr.ToServerReplyContext
+    End If
 
     For Each model As LKActivityPlanModel In svr.ModelList
       Dim vm As ActivityPlanViewModel = Me.VmList.Where(Function(x) x.Existing(model)).FirstOrDefault
@@ -106,6 +120,10 @@ Partial Public Class ActivityPlanViewModelCollection
       End If
 
       Dim ctx As Core.ServerReplyContext = Await vm.LoadActivityPlanSummaryAsync
+      If Not ctx.Success Then
+        Me.ActivityPlansLoading = False
+        Return ctx
+      End If
 
     Next
 
