@@ -71,7 +71,10 @@ Public Class VenueRoomViewModelCollection
     End Sub
 
     Public Async Function GetItemAsync(ID As Guid) As Task(Of ServerReplyContext)
-        Dim gr = Await New VenueRoomProxy(UseMaster).GetVenueRoomModelAsync(ID)
+        Dim gr As ServerModelReplyContext(Of VenueRoomModel)
+        Using pr As New VenueRoomProxy(UseMaster)
+            gr = Await pr.GetVenueRoomModelAsync(ID)
+        End Using
         ' On a failed or empty reply the current rows are left untouched, and the reply is
         ' still returned to the caller.
         If gr.Success AndAlso gr.Model IsNot Nothing Then
@@ -104,7 +107,10 @@ Public Class VenueRoomViewModelCollection
     ''' unless the caller asks otherwise.
     ''' </summary>
     Public Async Function GetItemsByVenueIDAsync(VenueID As Guid, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of VenueRoomModel))
-        Dim gr = Await New VenueRoomProxy(UseMaster).GetVenueRoomModelListByVenueIDAsync(VenueID)
+        Dim gr As ServerModelListReplyContext(Of VenueRoomModel)
+        Using pr As New VenueRoomProxy(UseMaster)
+            gr = Await pr.GetVenueRoomModelListByVenueIDAsync(VenueID)
+        End Using
         Await LoadListAsync(gr, ClearList)
         If Not IsDependancyViewModel Then
             LookupsLoaded = Await LoadLookupsAsync()
