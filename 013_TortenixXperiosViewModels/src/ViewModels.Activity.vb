@@ -25,8 +25,8 @@ Partial Public Class PupilActivityViewModelCollection
                 If Not Reply.Success Then
                     ' The failure is shown to the user here, before returning, so callers get
                     ' both the message and the returned context.
-                    BaseViewModel.DisplayErrorMessage("Get Audition Member", Response.ErrorContext, True, Nothing)
-                    Return Response.ToServerReplyContext()
+                    BaseViewModel.DisplayErrorMessage("Get Audition Member", Reply.ErrorContext, True, Nothing)
+                    Return New ServerObjectReplyContext(Of IPupilActivityViewModel)(Reply)
                 End If
 
                 ' A lookup can succeed and still return no record. That case is reported as
@@ -44,8 +44,8 @@ Partial Public Class PupilActivityViewModelCollection
             Using EventDelegateDC = New EventDelegateProxy(UseMaster, False)
                 Dim Reply = Await EventDelegateDC.EventDelegateLookupItemAsync(ID)
                 If Not Reply.Success Then
-                    BaseViewModel.DisplayErrorMessage("Get Event Delegate", Response.ErrorContext, True, Nothing)
-                    Return Response.ToServerReplyContext()
+                    BaseViewModel.DisplayErrorMessage("Get Event Delegate", Reply.ErrorContext, True, Nothing)
+                    Return New ServerObjectReplyContext(Of IPupilActivityViewModel)(Reply)
                 End If
 
                 If Reply.Model Is Nothing Then
@@ -59,8 +59,8 @@ Partial Public Class PupilActivityViewModelCollection
             Using ExamSessionApplicantDC = New ExamSessionApplicantProxy(UseMaster, False)
                 Dim Reply = Await ExamSessionApplicantDC.ExamSessionApplicantLookupItemAsync(ID)
                 If Not Reply.Success Then
-                    BaseViewModel.DisplayErrorMessage("Get Exam Session Applicant", Response.ErrorContext, True, Nothing)
-                    Return Response.ToServerReplyContext()
+                    BaseViewModel.DisplayErrorMessage("Get Exam Session Applicant", Reply.ErrorContext, True, Nothing)
+                    Return New ServerObjectReplyContext(Of IPupilActivityViewModel)(Reply)
                 End If
 
                 If Reply.Model Is Nothing Then
@@ -74,8 +74,8 @@ Partial Public Class PupilActivityViewModelCollection
             Using GroupMemberDC = New GroupMemberProxy(UseMaster, False)
                 Dim Reply = Await GroupMemberDC.GroupMemberLookupItemAsync(ID)
                 If Not Reply.Success Then
-                    BaseViewModel.DisplayErrorMessage("Get Group Member", Response.ErrorContext, True, Nothing)
-                    Return Response.ToServerReplyContext()
+                    BaseViewModel.DisplayErrorMessage("Get Group Member", Reply.ErrorContext, True, Nothing)
+                    Return New ServerObjectReplyContext(Of IPupilActivityViewModel)(Reply)
                 End If
 
                 If Reply.Model Is Nothing Then
@@ -89,8 +89,8 @@ Partial Public Class PupilActivityViewModelCollection
             Using HireDC = New HireProxy(UseMaster, False)
                 Dim Reply = Await HireDC.HireLookupItemAsync(ID)
                 If Not Reply.Success Then
-                    BaseViewModel.DisplayErrorMessage("Get Hire Member", Response.ErrorContext, True, Nothing)
-                    Return Response.ToServerReplyContext()
+                    BaseViewModel.DisplayErrorMessage("Get Hire Member", Reply.ErrorContext, True, Nothing)
+                    Return New ServerObjectReplyContext(Of IPupilActivityViewModel)(Reply)
                 End If
 
                 If Reply.Model Is Nothing Then
@@ -104,8 +104,8 @@ Partial Public Class PupilActivityViewModelCollection
             Using TuitionApplicantDC = New TuitionApplicantProxy(UseMaster, False)
                 Dim Reply = Await TuitionApplicantDC.TuitionApplicantLookupItemAsync(ID)
                 If Not Reply.Success Then
-                    BaseViewModel.DisplayErrorMessage("Get Tuition Applicant", Response.ErrorContext, True, Nothing)
-                    Return Response.ToServerReplyContext()
+                    BaseViewModel.DisplayErrorMessage("Get Tuition Applicant", Reply.ErrorContext, True, Nothing)
+                    Return New ServerObjectReplyContext(Of IPupilActivityViewModel)(Reply)
                 End If
 
                 If Reply.Model Is Nothing Then
@@ -119,8 +119,8 @@ Partial Public Class PupilActivityViewModelCollection
             Using StudyMemberDC = New StudyMemberProxy(UseMaster, False)
                 Dim Reply = Await StudyMemberDC.StudyMemberLookupItemAsync(ID)
                 If Not Reply.Success Then
-                    BaseViewModel.DisplayErrorMessage("Get Study Member", Response.ErrorContext, True, Nothing)
-                    Return Response.ToServerReplyContext()
+                    BaseViewModel.DisplayErrorMessage("Get Study Member", Reply.ErrorContext, True, Nothing)
+                    Return New ServerObjectReplyContext(Of IPupilActivityViewModel)(Reply)
                 End If
 
                 If Reply.Model Is Nothing Then
