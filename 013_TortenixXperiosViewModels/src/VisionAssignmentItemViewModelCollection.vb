@@ -307,7 +307,9 @@ Public Class VisionAssignmentItemViewModelCollection
 
         Dim lReply As ServerModelReplyContext(Of VisionAssignmentItemModel)
 
-        lReply = Await (New VisionAssignmentItemProxy(UseMaster, False)).GetVisionAssignmentItemModelAsync(ID)
+        Using lProxy As New VisionAssignmentItemProxy(UseMaster, False)
+            lReply = Await lProxy.GetVisionAssignmentItemModelAsync(ID)
+        End Using
 
         ' The list is cleared only after a successful reply with a model, so a failed fetch keeps
         ' the current items.
@@ -357,7 +359,9 @@ Public Class VisionAssignmentItemViewModelCollection
 
         Dim lReply As ServerModelListReplyContext(Of VisionAssignmentItemModel)
 
-        lReply = Await (New VisionAssignmentItemProxy(UseMaster, False)).GetVisionAssignmentItemModelListByVisionAssignmentAsync(VisionAssignment)
+        Using lProxy As New VisionAssignmentItemProxy(UseMaster, False)
+            lReply = Await lProxy.GetVisionAssignmentItemModelListByVisionAssignmentAsync(VisionAssignment)
+        End Using
 
         Await LoadListAsync(lReply, ClearList)
 
@@ -373,7 +377,9 @@ Public Class VisionAssignmentItemViewModelCollection
 
         Dim lReply As ServerModelListReplyContext(Of VisionAssignmentItemModel)
 
-        lReply = Await (New VisionAssignmentItemProxy(UseMaster, False)).GetVisionAssignmentItemModelListByVisionWorkflowItemAsync(VisionWorkflowItem)
+        Using lProxy As New VisionAssignmentItemProxy(UseMaster, False)
+            lReply = Await lProxy.GetVisionAssignmentItemModelListByVisionWorkflowItemAsync(VisionWorkflowItem)
+        End Using
 
         Await LoadListAsync(lReply, ClearList)
 
@@ -464,7 +470,7 @@ Public Class VisionAssignmentItemViewModelCollection
     Public Async Function UpdateListAsync(Optional ByVal ObjectStateAction As DataEnums.ObjectStateActionEnum = DataEnums.ObjectStateActionEnum.All) As Task(Of ServerReplyContext)
 
         Dim lReply As New ServerReplyContext
-        Dim lProxy As New VisionAssignmentItemProxy(UseMaster, False)
+        Using lProxy As New VisionAssignmentItemProxy(UseMaster, False)
 
         '-----------------------------------------------------------------------------------
         'Loop through items and allow further code hooks before the save happens
@@ -601,6 +607,8 @@ Public Class VisionAssignmentItemViewModelCollection
 
         ' When no update was needed and VmList is empty, this is the reply created at the start.
         Return lReply
+
+        End Using
 
     End Function
 
