@@ -71,7 +71,7 @@ Partial Public Class VisionAssignmentViewModel
                 End If
                 If (Me.TeacherID_EWCRegistrationCategory And 512) > 0 Then
                     If strValue <> "" Then strValue += " And "
-                    strValue += "ndependent School Learning Support Worker"
+                    strValue += "Independent School Learning Support Worker"
                 End If
                 If (Me.TeacherID_EWCRegistrationCategory And 64) > 0 Then
                     If strValue <> "" Then strValue += " And "
