@@ -383,7 +383,7 @@ Partial Public Class VisionAssignmentViewModel
         Get
             ' The designer gets False here, because there is no lookup to read.
             If Bootstrapper.IsDesignMode Then Return False
-            Return Moderator_TeacherLK?.VisionModerator
+            Return If(Moderator_TeacherLK?.VisionModerator, False)
         End Get
     End Property
 
@@ -422,7 +422,7 @@ Partial Public Class VisionAssignmentViewModel
     Public ReadOnly Property Moderator_VisionAdministrator As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Moderator_TeacherLK?.VisionAdministrator
+            Return If(Moderator_TeacherLK?.VisionAdministrator, False)
         End Get
     End Property
 
@@ -856,7 +856,7 @@ Partial Public Class VisionAssignmentViewModel
         Get
             ' The designer sample value is 0, because there is no lookup to read.
             If Bootstrapper.IsDesignMode Then Return 0
-            Return Moderator_TeacherLK?.EWCRegistrationCategory
+            Return If(Moderator_TeacherLK?.EWCRegistrationCategory, 0)
         End Get
     End Property
 
