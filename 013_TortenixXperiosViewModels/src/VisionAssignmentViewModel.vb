@@ -769,6 +769,11 @@ Partial Public Class VisionAssignmentViewModel
         End Get
         Set(value As Boolean)
             Dim oldValue = PartnerResponse.HasValue
+            If value = False Then
+                PartnerResponse = Nothing
+            ElseIf Not PartnerResponse.HasValue Then
+                PartnerResponse = New Byte()
+            End If
             RaisePropertyChanged("PartnerResponse_IsChecked")
             RaisePropertyChanged("PartnerResponse_Visible")
             PropertyModified("PartnerResponse_IsChecked", oldValue, True)
