@@ -18,7 +18,8 @@ Partial Public Class VisionAssignmentViewModelCollection : Inherits ListBaseView
         Return New ServerReplyContext
     End Function
     Async Function GetItemAsync(ID As Guid, VisionAssignmentDependantsFlag As VisionAssignmentDependantEnum) As Task(Of ServerReplyContext)
-        Dim ItemReply = Await New VisionAssignmentProxy(UseMaster, False).GetVisionAssignmentModelAsync(ID, VisionAssignmentDependantsFlag)
+        Using DP As New VisionAssignmentProxy(UseMaster, False)
+        Dim ItemReply = Await DP.GetVisionAssignmentModelAsync(ID, VisionAssignmentDependantsFlag)
         If ItemReply.Success AndAlso ItemReply.Model IsNot Nothing Then
             ' The list is cleared only once the item is found, so a failed or empty reply leaves
             ' the current list as it was.
@@ -32,6 +33,7 @@ Partial Public Class VisionAssignmentViewModelCollection : Inherits ListBaseView
             RaisePropertyChanged(NameOf(VmList)) : RaisePropertyChanged(NameOf(VmFilteredList))
         End If
         Return ItemReply
+        End Using
     End Function
     Public Async Function GetListAsync(Offset As Integer, Take As Integer) As Task(Of ServerReplyContext)
         Using DP As New VisionAssignmentProxy(UseMaster, False)
@@ -43,10 +45,12 @@ Partial Public Class VisionAssignmentViewModelCollection : Inherits ListBaseView
         End Using
     End Function
     Public Async Function GetItemsByTeacherIDAsync(TeacherID As Guid, Optional IncludeVisionAssignmentDependantsMask As Integer = 0, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
-        Dim VisionAssignmentModelListReply = Await New VisionAssignmentProxy(UseMaster, False).GetVisionAssignmentModelListByTeacherIDAsync(TeacherID, IncludeVisionAssignmentDependantsMask)
+        Using DP As New VisionAssignmentProxy(UseMaster, False)
+        Dim VisionAssignmentModelListReply = Await DP.GetVisionAssignmentModelListByTeacherIDAsync(TeacherID, IncludeVisionAssignmentDependantsMask)
         Await LoadListAsync(VisionAssignmentModelListReply, ClearList)
         ' Lookups are loaded only when this collection is not a dependant.
         If Not IsDependancyViewModel Then LookupsLoaded = Await LoadLookupsAsync()
         Return VisionAssignmentModelListReply
+        End Using
     End Function
 End Class
