@@ -11,7 +11,10 @@ Partial Public Class VisionAssignmentViewModelCollection
 	''' list rather than replacing it.
 	''' </summary>
 	Public Async Function GetItemsByModeratorAsync(Moderator As Guid, Optional IncludeVisionAssignmentDependantsMask As Integer = Nothing, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
-		Dim l = Await New VisionAssignmentProxy(Me.UseMaster, False).GetVisionAssignmentModelListByModeratorAsync(Moderator, IncludeVisionAssignmentDependantsMask)
+		Dim l As ServerModelListReplyContext(Of VisionAssignmentModel)
+		Using p As New VisionAssignmentProxy(Me.UseMaster, False)
+			l = Await p.GetVisionAssignmentModelListByModeratorAsync(Moderator, IncludeVisionAssignmentDependantsMask)
+		End Using
 		Await Me.LoadListAsync(l, ClearList)
 		' A dependency view model belongs to another view model, so it skips lookups and keeps
 		' its LookupsLoaded value. Otherwise the flag is overwritten on each call.
@@ -20,19 +23,28 @@ Partial Public Class VisionAssignmentViewModelCollection
 		Return l
 	End Function
 	Public Async Function GetItemsByPartnerAsync(Partner As Guid, Optional IncludeVisionAssignmentDependantsMask As Integer = Nothing, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
-		Dim l = Await New VisionAssignmentProxy(Me.UseMaster, False).GetVisionAssignmentModelListByPartnerAsync(Partner, IncludeVisionAssignmentDependantsMask)
+		Dim l As ServerModelListReplyContext(Of VisionAssignmentModel)
+		Using p As New VisionAssignmentProxy(Me.UseMaster, False)
+			l = Await p.GetVisionAssignmentModelListByPartnerAsync(Partner, IncludeVisionAssignmentDependantsMask)
+		End Using
 		Await Me.LoadListAsync(l, ClearList)
 		If Not Me.IsDependancyViewModel Then Me.LookupsLoaded = Await Me.LoadLookupsAsync()
 		Return l
 	End Function
 	Public Async Function GetItemsByVisionPeriodAsync(VisionPeriod As Guid, Optional IncludeVisionAssignmentDependantsMask As Integer = Nothing, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
-		Dim l = Await New VisionAssignmentProxy(Me.UseMaster, False).GetVisionAssignmentModelListByVisionPeriodAsync(VisionPeriod, IncludeVisionAssignmentDependantsMask)
+		Dim l As ServerModelListReplyContext(Of VisionAssignmentModel)
+		Using p As New VisionAssignmentProxy(Me.UseMaster, False)
+			l = Await p.GetVisionAssignmentModelListByVisionPeriodAsync(VisionPeriod, IncludeVisionAssignmentDependantsMask)
+		End Using
 		Await Me.LoadListAsync(l, ClearList)
 		If Not Me.IsDependancyViewModel Then Me.LookupsLoaded = Await Me.LoadLookupsAsync()
 		Return l
 	End Function
 	Public Async Function GetItemsByVisionWorkflowAsync(VisionWorkflow As Guid, Optional IncludeVisionAssignmentDependantsMask As Integer = Nothing, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
-		Dim l = Await New VisionAssignmentProxy(Me.UseMaster, False).GetVisionAssignmentModelListByVisionWorkflowAsync(VisionWorkflow, IncludeVisionAssignmentDependantsMask)
+		Dim l As ServerModelListReplyContext(Of VisionAssignmentModel)
+		Using p As New VisionAssignmentProxy(Me.UseMaster, False)
+			l = Await p.GetVisionAssignmentModelListByVisionWorkflowAsync(VisionWorkflow, IncludeVisionAssignmentDependantsMask)
+		End Using
 		Await Me.LoadListAsync(l, ClearList)
 		If Not Me.IsDependancyViewModel Then Me.LookupsLoaded = Await Me.LoadLookupsAsync()
 		Return l
