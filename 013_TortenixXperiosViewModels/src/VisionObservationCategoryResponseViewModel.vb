@@ -314,7 +314,7 @@ Partial Public Class VisionObservationCategoryResponseViewModel
             ' section response was already linked.
             If value = False Then
                 VisionObservationSectionResponse = Nothing
-            ElseIf Me.AvailableVisionObservationSectionResponseLK.Count = 0 Then
+            ElseIf Me.AvailableVisionObservationSectionResponseLK Is Nothing OrElse Me.AvailableVisionObservationSectionResponseLK.Count = 0 Then
                 DisplayMessage("Select " & VisionObservationSectionResponse_Label, $"No 'Vision Observation Section Responses' found. Please close this form and define at least one 'Vision Observation Section Response' in order to select this option")
             Else
                 Me.VisionObservationSectionResponse_VisionObservationSectionResponseLK = Me.AvailableVisionObservationSectionResponseLK(0)
