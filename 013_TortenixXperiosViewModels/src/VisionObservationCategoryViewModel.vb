@@ -724,8 +724,10 @@ Partial Public Class VisionObservationCategoryViewModel
         '
         '   Get Item
         '
-        Dim proxy As New DataProxy.VisionObservationCategoryProxy(UseMaster, False)
-        Dim mc As ServerModelReplyContext(Of VisionObservationCategoryModel) = Await proxy.GetVisionObservationCategoryModelAsync(ID)
+        Dim mc As ServerModelReplyContext(Of VisionObservationCategoryModel)
+        Using proxy As New DataProxy.VisionObservationCategoryProxy(UseMaster, False)
+            mc = Await proxy.GetVisionObservationCategoryModelAsync(ID)
+        End Using
 
         If mc.Success() Then
 
@@ -820,7 +822,7 @@ Partial Public Class VisionObservationCategoryViewModel
         Dim SRC As ServerReplyContext = Await BeforeUpdateProcessUserCodeAsync()
         If SRC.Success Then
 
-            Dim proxy As New DataProxy.VisionObservationCategoryProxy(UseMaster, False)
+            Using proxy As New DataProxy.VisionObservationCategoryProxy(UseMaster, False)
 
             '
             '   Persist record changes to db
@@ -831,6 +833,7 @@ Partial Public Class VisionObservationCategoryViewModel
                 '   Call User Code to carry out any processing that needs to be done before to update.
                 '
                 SRC = Await BeforeUpdateUserCodeAsync()
+                If Not SRC.Success Then Return SRC
 
                 ' UpdateStages is counted before the update call and UpdateProgress after it. A
                 ' failed update still advances both counters.
@@ -877,6 +880,8 @@ Partial Public Class VisionObservationCategoryViewModel
                 End If
 
             End If
+
+            End Using
 
             ' This runs whenever the earlier steps succeeded, including when ItemModel had no
             ' changes and nothing was sent to the proxy.
@@ -973,7 +978,7 @@ Partial Public Class VisionObservationCategoryViewModel
             '
             '   Update LK record
             '
-            If LKVisionObservationCategoryViewModelCollection IsNot Nothing Then
+            If LKVisionObservationCategoryViewModelCollection IsNot Nothing AndAlso LKVisionObservationCategoryViewModelCollection.VMLK IsNot Nothing Then
 
                 LKVisionObservationCategoryViewModel = LKVisionObservationCategoryViewModelCollection.VMLK.Where(Function(x)
                                                                                                                      Return x.ID = VisionObservationCategory
