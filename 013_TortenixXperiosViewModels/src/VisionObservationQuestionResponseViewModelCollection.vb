@@ -261,7 +261,10 @@ Public Class VisionObservationQuestionResponseViewModelCollection
     End Function
 
     Public Async Function GetItemAsync(ByVal ID As Guid) As Task(Of ServerReplyContext)
-        Dim objServerReply As ServerModelReplyContext(Of VisionObservationQuestionResponseModel) = Await (New VisionObservationQuestionResponseProxy(MyBase.UseMaster, False)).GetVisionObservationQuestionResponseModelAsync(ID)
+        Dim objServerReply As ServerModelReplyContext(Of VisionObservationQuestionResponseModel)
+        Using objProxy As New VisionObservationQuestionResponseProxy(MyBase.UseMaster, False)
+            objServerReply = Await objProxy.GetVisionObservationQuestionResponseModelAsync(ID)
+        End Using
         ' The list is only cleared when the reply succeeds with a model. On failure or an empty
         ' model, the current list stays and the reply is returned as is.
         If (objServerReply.Success = True AndAlso objServerReply.Model IsNot Nothing) Then
@@ -292,7 +295,10 @@ Public Class VisionObservationQuestionResponseViewModelCollection
     ''' lookup loaders clear by default.
     ''' </summary>
     Public Async Function GetItemsByVisionObservationCategoryResponseAsync(ByVal VisionObservationCategoryResponse As Guid, Optional ByVal ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionObservationQuestionResponseModel))
-        Dim objServerReply As ServerModelListReplyContext(Of VisionObservationQuestionResponseModel) = Await (New VisionObservationQuestionResponseProxy(MyBase.UseMaster, False)).GetVisionObservationQuestionResponseModelListByVisionObservationCategoryResponseAsync(VisionObservationCategoryResponse)
+        Dim objServerReply As ServerModelListReplyContext(Of VisionObservationQuestionResponseModel)
+        Using objProxy As New VisionObservationQuestionResponseProxy(MyBase.UseMaster, False)
+            objServerReply = Await objProxy.GetVisionObservationQuestionResponseModelListByVisionObservationCategoryResponseAsync(VisionObservationCategoryResponse)
+        End Using
         Await LoadListAsync(objServerReply, ClearList)
         If (MyBase.IsDependancyViewModel = False) Then
             MyBase.LookupsLoaded = Await LoadLookupsAsync()
@@ -300,7 +306,10 @@ Public Class VisionObservationQuestionResponseViewModelCollection
         Return objServerReply
     End Function
     Public Async Function GetItemsByVisionObservationQuestionAsync(ByVal VisionObservationQuestion As Guid, Optional ByVal ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionObservationQuestionResponseModel))
-        Dim objServerReply As ServerModelListReplyContext(Of VisionObservationQuestionResponseModel) = Await (New VisionObservationQuestionResponseProxy(MyBase.UseMaster, False)).GetVisionObservationQuestionResponseModelListByVisionObservationQuestionAsync(VisionObservationQuestion)
+        Dim objServerReply As ServerModelListReplyContext(Of VisionObservationQuestionResponseModel)
+        Using objProxy As New VisionObservationQuestionResponseProxy(MyBase.UseMaster, False)
+            objServerReply = Await objProxy.GetVisionObservationQuestionResponseModelListByVisionObservationQuestionAsync(VisionObservationQuestion)
+        End Using
         Await LoadListAsync(objServerReply, ClearList)
         If (MyBase.IsDependancyViewModel = False) Then
             MyBase.LookupsLoaded = Await LoadLookupsAsync()
@@ -310,7 +319,10 @@ Public Class VisionObservationQuestionResponseViewModelCollection
     Public Async Function GetItemsByVisionObservationCategoryResponseVisionObservationQuestionAsync(ByVal VisionObservationCategoryResponse As Guid,
                                                                                                     ByVal VisionObservationQuestion As Guid,
                                                                                                     Optional ByVal ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionObservationQuestionResponseModel))
-        Dim objServerReply As ServerModelListReplyContext(Of VisionObservationQuestionResponseModel) = Await (New VisionObservationQuestionResponseProxy(MyBase.UseMaster, False)).GetVisionObservationQuestionResponseModelListByVisionObservationCategoryResponseVisionObservationQuestionAsync(VisionObservationCategoryResponse, VisionObservationQuestion)
+        Dim objServerReply As ServerModelListReplyContext(Of VisionObservationQuestionResponseModel)
+        Using objProxy As New VisionObservationQuestionResponseProxy(MyBase.UseMaster, False)
+            objServerReply = Await objProxy.GetVisionObservationQuestionResponseModelListByVisionObservationCategoryResponseVisionObservationQuestionAsync(VisionObservationCategoryResponse, VisionObservationQuestion)
+        End Using
         Await LoadListAsync(objServerReply, ClearList)
         If (MyBase.IsDependancyViewModel = False) Then
             MyBase.LookupsLoaded = Await LoadLookupsAsync()
@@ -366,7 +378,7 @@ Public Class VisionObservationQuestionResponseViewModelCollection
     ''' </summary>
     Public Async Function UpdateListAsync(Optional ByVal ObjectStateAction As ObjectStateActionEnum = ObjectStateActionEnum.IncludeAllEdited) As Task(Of ServerReplyContext)
         Dim objReply As New ServerReplyContext
-        Dim objProxy As New VisionObservationQuestionResponseProxy(MyBase.UseMaster, False)
+        Using objProxy As New VisionObservationQuestionResponseProxy(MyBase.UseMaster, False)
         Dim lstAddedOrModified As New List(Of VisionObservationQuestionResponseModel)
         Dim lstDeleted As New List(Of Guid)
 
@@ -477,6 +489,7 @@ Public Class VisionObservationQuestionResponseViewModelCollection
                 VmList.Remove(objVm)
             End If
         Next
+        End Using
 
         Return objReply
     End Function
