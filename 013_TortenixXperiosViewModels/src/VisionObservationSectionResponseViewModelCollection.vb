@@ -258,17 +258,19 @@ Public Class VisionObservationSectionResponseViewModelCollection
     ''' comes back, the existing list is kept.
     ''' </summary>
     Public Async Function GetItemAsync(ID As Guid) As Task(Of ServerReplyContext)
-        Dim serverReply = Await (New VisionObservationSectionResponseProxy(Me.UseMaster)).GetVisionObservationSectionResponseModelAsync(ID)
-        If serverReply.Success AndAlso serverReply.Model IsNot Nothing Then
-            Me.VmList.Clear()
-            Await New VisionObservationSectionResponseViewModel(Me, True, serverReply.Model).InitialiseDataloadAsync
-            If Not Me.IsDependancyViewModel Then
-                Me.LookupsLoaded = Await Me.LoadLookupsAsync
+        Using Proxy As New VisionObservationSectionResponseProxy(Me.UseMaster)
+            Dim serverReply = Await Proxy.GetVisionObservationSectionResponseModelAsync(ID)
+            If serverReply.Success AndAlso serverReply.Model IsNot Nothing Then
+                Me.VmList.Clear()
+                Await New VisionObservationSectionResponseViewModel(Me, True, serverReply.Model).InitialiseDataloadAsync
+                If Not Me.IsDependancyViewModel Then
+                    Me.LookupsLoaded = Await Me.LoadLookupsAsync
+                End If
+                Me.RaisePropertyChanged(NameOf(Me.VmList))
+                Me.RaisePropertyChanged(NameOf(Me.VmFilteredList))
             End If
-            Me.RaisePropertyChanged(NameOf(Me.VmList))
-            Me.RaisePropertyChanged(NameOf(Me.VmFilteredList))
-        End If
-        Return serverReply
+            Return serverReply
+        End Using
     End Function
 
     ''' <summary>
@@ -289,7 +291,10 @@ Public Class VisionObservationSectionResponseViewModelCollection
     ''' unless the caller asks for a clear.
     ''' </summary>
     Public Async Function GetItemsByVisionAssignmentItemAsync(VisionAssignmentItem As Guid, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionObservationSectionResponseModel))
-        Dim serverReply = Await (New VisionObservationSectionResponseProxy(Me.UseMaster)).GetVisionObservationSectionResponseModelListByVisionAssignmentItemAsync(VisionAssignmentItem)
+        Dim serverReply As ServerModelListReplyContext(Of VisionObservationSectionResponseModel)
+        Using Proxy As New VisionObservationSectionResponseProxy(Me.UseMaster)
+            serverReply = Await Proxy.GetVisionObservationSectionResponseModelListByVisionAssignmentItemAsync(VisionAssignmentItem)
+        End Using
         Await Me.LoadListAsync(serverReply, ClearList)
         If Not Me.IsDependancyViewModel Then
             Me.LookupsLoaded = Await Me.LoadLookupsAsync
@@ -298,7 +303,10 @@ Public Class VisionObservationSectionResponseViewModelCollection
     End Function
 
     Public Async Function GetItemsByVisionObservationSectionAsync(VisionObservationSection As Guid, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionObservationSectionResponseModel))
-        Dim serverReply = Await (New VisionObservationSectionResponseProxy(Me.UseMaster)).GetVisionObservationSectionResponseModelListByVisionObservationSectionAsync(VisionObservationSection)
+        Dim serverReply As ServerModelListReplyContext(Of VisionObservationSectionResponseModel)
+        Using Proxy As New VisionObservationSectionResponseProxy(Me.UseMaster)
+            serverReply = Await Proxy.GetVisionObservationSectionResponseModelListByVisionObservationSectionAsync(VisionObservationSection)
+        End Using
         Await Me.LoadListAsync(serverReply, ClearList)
         If Not Me.IsDependancyViewModel Then
             Me.LookupsLoaded = Await Me.LoadLookupsAsync
@@ -350,7 +358,7 @@ Public Class VisionObservationSectionResponseViewModelCollection
     ''' </summary>
     Public Async Function UpdateListAsync(Optional ByVal ObjectStateAction As DataEnums.ObjectStateActionEnum = DataEnums.ObjectStateActionEnum.UpdateToLocalAndServer) As Task(Of ServerReplyContext)
         Dim serverReply As New ServerReplyContext
-        Dim expConnection1 As New VisionObservationSectionResponseProxy(Me.UseMaster)
+        Using expConnection1 As New VisionObservationSectionResponseProxy(Me.UseMaster)
         Dim saveCollection As New List(Of VisionObservationSectionResponseModel)
         Dim deleteCollection As New List(Of Guid)
 
@@ -458,6 +466,7 @@ Public Class VisionObservationSectionResponseViewModelCollection
             End If
         Next
 
+        End Using
 
         Return serverReply
     End Function
