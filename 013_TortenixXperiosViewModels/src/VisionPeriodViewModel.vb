@@ -581,7 +581,7 @@ Public Class VisionPeriodViewModel
 
         BeforeGetItem()
 
-        Dim vp As New VisionPeriodProxy(Me.UseMaster, False)
+        Using vp As New VisionPeriodProxy(Me.UseMaster, False)
         Dim sr = Await vp.GetVisionPeriodModelAsync(Me.ID)
         ' A successful reply with no model is turned into a failure with a not-found error. The
         ' caller never gets Success with a Nothing model.
@@ -609,6 +609,7 @@ Public Class VisionPeriodViewModel
         End If
 
         Return sr.ToServerReplyContext
+        End Using
     End Function
 
     Public Overloads Overrides Async Function GetLookupItemAsync() As Task(Of ServerReplyContext)
@@ -646,12 +647,13 @@ Public Class VisionPeriodViewModel
         Dim updsr = Await BeforeUpdateProcessUserCodeAsync()
         ' A failure in the pre-process user code stops the save before anything is sent.
         If updsr.Success = False Then Return updsr
-        Dim vp As New VisionPeriodProxy(Me.UseMaster, False)
+        Using vp As New VisionPeriodProxy(Me.UseMaster, False)
 
         ' When the record is unchanged, nothing is sent and only the after-process user code can
         ' run.
         If Me.ItemModel.IsAddedOrModifiedOrDeleted Then
             updsr = Await BeforeUpdateUserCodeAsync()
+            If updsr.Success = False Then Return updsr
             ' UpdateStages is counted before the server call and UpdateProgress after it, so a
             ' failed update leaves progress one stage short.
             Me.UpdateStages += 1
@@ -696,6 +698,7 @@ Public Class VisionPeriodViewModel
         End If
 
         Return updsr
+        End Using
     End Function
     ''' <summary>
     ''' Mirrors the saved record into the sync store and, when a lookup collection is given, into
