@@ -237,7 +237,7 @@ Partial Public Class VisionWorkflowItemViewModel
       Else
         ' With no forms to choose from, the user is told so and TortenixForm stays Nothing. The
         ' IsChecked notification below then makes the box show unticked again.
-        If AvailableTortenixFormLK.Count = 0 Then
+        If AvailableTortenixFormLK Is Nothing OrElse AvailableTortenixFormLK.Count = 0 Then
           BaseViewModel.DisplayMessage("Select " + TortenixForm_Label, "No 'Tortenix Forms' found. Please close this form and define at least one 'Tortenix Form' in order to select this option")
         Else
           ' Ticking picks the first available form. AvailableTortenixFormLK is evaluated again
@@ -794,7 +794,7 @@ Partial Public Class VisionWorkflowItemViewModel
       Else
         ' As with TortenixForm_IsChecked, having no observations leaves the value Nothing and
         ' the box reverts.
-        If AvailableVisionObservationLK.Count = 0 Then
+        If AvailableVisionObservationLK Is Nothing OrElse AvailableVisionObservationLK.Count = 0 Then
           BaseViewModel.DisplayMessage("Select " + VisionObservation_Label, "No 'Vision Observations' found. Please close this form and define at least one 'Vision Observation' in order to select this option")
         Else
           ' Ticking picks the first available observation.
