@@ -336,7 +336,9 @@ Public Class VisionWorkflowItemViewModelCollection
     ''' </summary>
     Public Async Function GetItemAsync(ByVal ID As Guid) As Task(Of ServerReplyContext)
         Dim ServerReply As ServerModelReplyContext(Of VisionWorkflowItemModel)
-        ServerReply = Await New DataProxy.VisionWorkflowItemProxy(UseMaster, False).GetVisionWorkflowItemModelAsync(ID)
+        Using Proxy As New DataProxy.VisionWorkflowItemProxy(UseMaster, False)
+            ServerReply = Await Proxy.GetVisionWorkflowItemModelAsync(ID)
+        End Using
         If ServerReply.Success = True AndAlso ServerReply.Model IsNot Nothing Then
             VmList.Clear()
             Await New VisionWorkflowItemViewModel(Me, True, ServerReply.Model, Nothing, False).InitialiseDataloadAsync()
@@ -368,7 +370,9 @@ Public Class VisionWorkflowItemViewModelCollection
     ''' </summary>
     Public Async Function GetItemsByTortenixFormAsync(ByVal TortenixForm As Guid, Optional ByVal ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionWorkflowItemModel))
         Dim ServerReply As ServerModelListReplyContext(Of VisionWorkflowItemModel)
-        ServerReply = Await New DataProxy.VisionWorkflowItemProxy(UseMaster, False).GetVisionWorkflowItemModelListByTortenixFormAsync(TortenixForm)
+        Using Proxy As New DataProxy.VisionWorkflowItemProxy(UseMaster, False)
+            ServerReply = Await Proxy.GetVisionWorkflowItemModelListByTortenixFormAsync(TortenixForm)
+        End Using
         Await LoadListAsync(ServerReply, ClearList)
         If (IsDependancyViewModel = False) Then
             LookupsLoaded = Await LoadLookupsAsync()
@@ -377,7 +381,9 @@ Public Class VisionWorkflowItemViewModelCollection
     End Function
     Public Async Function GetItemsByVisionObservationAsync(ByVal VisionObservation As Guid, Optional ByVal ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionWorkflowItemModel))
         Dim ServerReply As ServerModelListReplyContext(Of VisionWorkflowItemModel)
-        ServerReply = Await New DataProxy.VisionWorkflowItemProxy(UseMaster, False).GetVisionWorkflowItemModelListByVisionObservationAsync(VisionObservation)
+        Using Proxy As New DataProxy.VisionWorkflowItemProxy(UseMaster, False)
+            ServerReply = Await Proxy.GetVisionWorkflowItemModelListByVisionObservationAsync(VisionObservation)
+        End Using
         Await LoadListAsync(ServerReply, ClearList)
         If (IsDependancyViewModel = False) Then
             LookupsLoaded = Await LoadLookupsAsync()
@@ -386,7 +392,9 @@ Public Class VisionWorkflowItemViewModelCollection
     End Function
     Public Async Function GetItemsByVisionWorkflowAsync(ByVal VisionWorkflow As Guid, Optional ByVal ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionWorkflowItemModel))
         Dim ServerReply As ServerModelListReplyContext(Of VisionWorkflowItemModel)
-        ServerReply = Await New DataProxy.VisionWorkflowItemProxy(UseMaster, False).GetVisionWorkflowItemModelListByVisionWorkflowAsync(VisionWorkflow)
+        Using Proxy As New DataProxy.VisionWorkflowItemProxy(UseMaster, False)
+            ServerReply = Await Proxy.GetVisionWorkflowItemModelListByVisionWorkflowAsync(VisionWorkflow)
+        End Using
         Await LoadListAsync(ServerReply, ClearList)
         If (IsDependancyViewModel = False) Then
             LookupsLoaded = Await LoadLookupsAsync()
@@ -442,7 +450,7 @@ Public Class VisionWorkflowItemViewModelCollection
     Public Async Function UpdateListAsync(Optional ByVal ObjectStateAction As DataEnums.ObjectStateActionEnum = DataEnums.ObjectStateActionEnum.Save) As Task(Of ServerReplyContext)
 
         Dim ServerReply As New ServerReplyContext()
-        Dim Proxy As New DataProxy.VisionWorkflowItemProxy(UseMaster, False)
+        Using Proxy As New DataProxy.VisionWorkflowItemProxy(UseMaster, False)
         Dim ModelList As New List(Of VisionWorkflowItemModel)
         Dim DeleteList As New List(Of Guid)
         For Each VM As VisionWorkflowItemViewModel In VmList
@@ -567,6 +575,7 @@ Public Class VisionWorkflowItemViewModelCollection
                 VmList.Remove(VM)
             End If
         Next VM
+        End Using
         Return ServerReply
 
     End Function
