@@ -328,6 +328,7 @@ Public Class VisionWorkflowViewModel
         ' Only the after-process user code runs.
         If ItemModel.IsAddedOrModifiedOrDeleted Then
             ServerReply = Await BeforeUpdateUserCodeAsync()
+            If ServerReply.Success = False Then Return ServerReply
             ' UpdateStages is raised before the call and UpdateProgress after it. A failed update
             ' therefore leaves progress one behind stages.
             UpdateStages += 1
@@ -399,9 +400,9 @@ Public Class VisionWorkflowViewModel
             End If
         ElseIf ItemModel.WasDeleted Then
             Dim LKVisionWorkflowViewModel As LKVisionWorkflowViewModel = Nothing
-            If LKVisionWorkflowViewModelCollection IsNot Nothing Then
+            If LKVisionWorkflowViewModelCollection IsNot Nothing AndAlso LKVisionWorkflowViewModelCollection.VMLK IsNot Nothing Then
                 LKVisionWorkflowViewModel = LKVisionWorkflowViewModelCollection.VMLK.Where(Function(x) x.ID = VisionWorkflow).FirstOrDefault
-                Dim LKVisionWorkflowModel = LKVisionWorkflowViewModel.LKVisionWorkflowModel
+                Dim LKVisionWorkflowModel = If(LKVisionWorkflowViewModel Is Nothing, Nothing, LKVisionWorkflowViewModel.LKVisionWorkflowModel)
                 LKVisionWorkflowViewModelCollection.VMLK.Remove(LKVisionWorkflowViewModel)
                 ' Once the filtered list is empty, the current lookup is cleared. Otherwise the
                 ' selection is reset to -1 rather than moved to a neighbour.
