@@ -66,7 +66,7 @@ Partial Public Class WardViewModel
             If value = False Then
                 LocalAuthority = Nothing
             Else
-                If AvailableLocalAuthorityLK.Count = 0 Then
+                If AvailableLocalAuthorityLK Is Nothing OrElse AvailableLocalAuthorityLK.Count = 0 Then
                     DisplayMessage("Select " & LocalAuthority_Label, "No 'Local Authoritys' found. Please close this form and define at least one 'Local Authority' in order to select this option")
                 Else
                     LocalAuthority_LocalAuthorityLK = Me.AvailableLocalAuthorityLK(0)
@@ -429,7 +429,8 @@ Partial Public Class WardViewModel
 
         Call BeforeGetItem()
 
-        Dim Reply = Await New WardProxy(UseMaster, False).GetWardModelAsync(ID)
+        Using Proxy As New WardProxy(UseMaster, False)
+        Dim Reply = Await Proxy.GetWardModelAsync(ID)
         With Reply
             'comment: If successful update the view model
             '         if not let the caller handle this condition
@@ -456,6 +457,7 @@ Partial Public Class WardViewModel
             End If
             Return .ToServerReplyContext
         End With
+        End Using
     End Function
     Public Overrides Async Function GetLookupItemAsync() As Task(Of ServerReplyContext)
         ' An existing lookup view model is kept, and no server call is made.
@@ -488,7 +490,7 @@ Partial Public Class WardViewModel
         Dim Reply As ServerReplyContext = Await BeforeUpdateProcessUserCodeAsync()
         'comment: for modal edit only: . [ModelDialogResult] will be set to Cancel if aborted
         If Reply.Success Then
-            Dim Proxy As New WardProxy(UseMaster, False)
+            Using Proxy As New WardProxy(UseMaster, False)
 
             ' An unchanged model makes no server call, but Reply is still successful, so
             ' AfterUpdateProcessUserCodeAsync still runs below.
@@ -498,7 +500,7 @@ Partial Public Class WardViewModel
                 '         . Add your own logic and call ctx.Abort() if the save operation needs to be aborted
                 UpdateStages += 1
 
-                Reply = Await Proxy.UpdateWardModelAsync(ItemModel)
+                If Reply.Success = True Then Reply = Await Proxy.UpdateWardModelAsync(ItemModel)
                 UpdateProgress += 1
                 If Reply.Success = True Then
                     'comment: If all left over changes are accepted from child collections
@@ -524,6 +526,7 @@ Partial Public Class WardViewModel
                     End If
                 End If
             End If
+            End Using
         End If
         ' The after-process user code runs only when every earlier step succeeded. A failed
         ' before-process step returns its own reply with nothing saved.
@@ -590,7 +593,7 @@ Partial Public Class WardViewModel
             ElseIf Me.ItemModel.WasDeleted Then
                 'comment: If only the [deleted flag] is changed in the base form to deleted then find our record of this record in the master list before we update the sync table
                 Dim CurrentLKSelected As LKWardViewModel = Nothing
-                If LKWardViewModelCollection IsNot Nothing Then
+                If LKWardViewModelCollection IsNot Nothing AndAlso LKWardViewModelCollection.VMLK IsNot Nothing Then
                     CurrentLKSelected = LKWardViewModelCollection.VMLK.Where(Function(x) x.LKWardModel.Ward = ItemModel.Ward).FirstOrDefault
                     'comment: remove our record from the master Lookup list.
                     If CurrentLKSelected IsNot Nothing Then
