@@ -140,7 +140,10 @@ Public Class WebLinkViewModelCollection
 #End Region
 
     Public Async Function GetItemAsync(ByVal ID As Guid) As Task(Of ServerReplyContext)
-        Dim ServerReply As ServerModelReplyContext(Of WebLinkModel) = Await New WebLinkProxy(MyBase.UseMaster, False).GetWebLinkModelAsync(ID)
+        Dim ServerReply As ServerModelReplyContext(Of WebLinkModel)
+        Using Proxy As New WebLinkProxy(MyBase.UseMaster, False)
+            ServerReply = Await Proxy.GetWebLinkModelAsync(ID)
+        End Using
 
         ' The list is cleared only once a model has actually arrived, so a failed or empty reply
         ' keeps the current items.
@@ -184,7 +187,10 @@ Public Class WebLinkViewModelCollection
     ''' </summary>
     Public Async Function GetItemsByWebLinkTypeWebLinkKeyAsync(ByVal WebLinkType As Integer, ByVal WebLinkKey As Guid, Optional ByVal ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of WebLinkModel))
 
-        Dim ServerReply As ServerModelListReplyContext(Of WebLinkModel) = Await New WebLinkProxy(MyBase.UseMaster, False).GetWebLinkModelListByWebLinkTypeWebLinkKeyAsync(WebLinkType, WebLinkKey)
+        Dim ServerReply As ServerModelListReplyContext(Of WebLinkModel)
+        Using Proxy As New WebLinkProxy(MyBase.UseMaster, False)
+            ServerReply = Await Proxy.GetWebLinkModelListByWebLinkTypeWebLinkKeyAsync(WebLinkType, WebLinkKey)
+        End Using
 
         Await Me.LoadListAsync(ServerReply, ClearList)
 
@@ -247,7 +253,8 @@ Public Class WebLinkViewModelCollection
 
         '' bulk update any changed items
         ''
-        With New WebLinkProxy(UseMaster, False)
+        Using Proxy As New WebLinkProxy(UseMaster, False)
+        With Proxy
 
             Dim ToUpdateList As List(Of WebLinkModel) = Me.VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)).Select(Function(WebLinkViewModel) WebLinkViewModel.ItemModel).ToList
             ' A single bulk call covers all changed rows. With no changes, the update hooks are
@@ -275,6 +282,7 @@ Public Class WebLinkViewModelCollection
             End If
 
         End With
+        End Using
 
         ' This runs for every item, even when nothing was saved. The first failure clears that
         ' item's Modified flag and stops, so later items and the accept step are not reached.
