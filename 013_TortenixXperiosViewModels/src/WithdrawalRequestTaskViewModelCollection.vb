@@ -335,6 +335,7 @@ Public Class WithdrawalRequestTaskViewModelCollection
       ' This must run first because it creates PupilActivityViewModelCollection, which the next
       ' line and every viewmodel constructor below use.
       svrReply = Await Me.InitialiseDataloadAsync
+      If svrReply.Success = False Then BaseViewModel.DisplayErrorMessage("Process Withdrawal Request", svrReply.ErrorContext, True, Nothing) : Exit Function
 
       ' Links the collection back to the task being processed.
       PupilActivityViewModelCollection.CommonTaskViewModel = TaskViewModel
