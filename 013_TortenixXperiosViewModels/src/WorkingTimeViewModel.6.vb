@@ -475,7 +475,7 @@ Partial Public Class WorkingTimeViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return ContactID_ContactLK?.Individual
+                Return If(ContactID_ContactLK?.Individual, False)
             End If
         End Get
     End Property
