@@ -33,8 +33,10 @@ Partial Public Class WorkingTimeViewModel
             Me.ItemModel = sm.Model
         
             Dim sr As ServerReplyContext = Await LoadLinkedTablesAsync()
+            If Not sr.Success Then Return sr
             Dim sol As ServerReplyContext = Await AfterGetItemAsync()
-            ' This is cleared after the load hooks run, so the loaded record always starts out
+            If Not sol.Success Then Return sol
+            ' This is cleared after the load hooks succeed, so a fully loaded record starts out
             ' unmodified.
             Modified = False
         End If
