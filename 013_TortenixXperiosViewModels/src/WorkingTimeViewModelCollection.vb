@@ -503,7 +503,7 @@ Public Class WorkingTimeViewModelCollection
     ''' </summary>
     Public Async Function UpdateListAsync(Optional ByVal ObjectStateAction As ObjectStateActionEnum = ObjectStateActionEnum.All) As Task(Of ServerReplyContext)
         Dim ServerReply As New ServerReplyContext
-        Dim proxy As New WorkingTimeProxy(Me.UseMaster, False)
+        Using proxy As New WorkingTimeProxy(Me.UseMaster, False)
         Dim datalist As New List(Of WorkingTimeModel)
         Dim deletedidlist As New List(Of Guid)
 
@@ -659,6 +659,7 @@ Public Class WorkingTimeViewModelCollection
                 Me.VmList.Remove(VM)
             End If
         Next
+        End Using
         ' With nothing to save, this is the last process hook's reply, or a fresh context when
         ' VmList is empty.
         Return ServerReply
@@ -753,7 +754,7 @@ Public Class WorkingTimeViewModelCollection
     ''' missing record leaves the current list as it was, and the reply is still returned.
     ''' </summary>
     Public Async Function GetItemAsync(ByVal ID As Guid) As Task(Of ServerReplyContext)
-        Dim WorkingTimeProxy As New WorkingTimeProxy(Me.UseMaster, False)
+        Using WorkingTimeProxy As New WorkingTimeProxy(Me.UseMaster, False)
         Dim ModelReply = Await WorkingTimeProxy.GetWorkingTimeModelAsync(ID)
         If ModelReply.Success AndAlso ModelReply.Model IsNot Nothing Then
             Me.VmList.Clear()
@@ -767,6 +768,7 @@ Public Class WorkingTimeViewModelCollection
             Me.RaisePropertyChanged("VmFilteredList")
         End If
         Return ModelReply
+        End Using
 
     End Function
 
@@ -792,7 +794,7 @@ Public Class WorkingTimeViewModelCollection
     ''' </summary>
     Public Async Function GetItemsByContactIDAsync(ContactID As Guid,
     Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of WorkingTimeModel))
-        Dim WorkingTimeProxy As New WorkingTimeProxy(Me.UseMaster, False)
+        Using WorkingTimeProxy As New WorkingTimeProxy(Me.UseMaster, False)
         Dim ModelListReply = Await WorkingTimeProxy.GetWorkingTimeModelListByContactIDAsync(ContactID)
         Await Me.LoadListAsync(ModelListReply, ClearList)
         ' Lookups are loaded even when the list reply failed.
@@ -800,6 +802,7 @@ Public Class WorkingTimeViewModelCollection
             Me.LookupsLoaded = Await Me.LoadLookupsAsync()
         End If
         Return ModelListReply
+        End Using
 
     End Function
 
