@@ -364,6 +364,9 @@ Public Class ZendevioAccessViewModel
     Public Async Function LoadAsync(ZendevioContactModel As ZendevioContactModel, ContactViewModel As ContactViewModel) As Task(Of ServerReplyContext)
         Dim vReply As New ServerReplyContext
         AssociatedContactModelLoaded = False
+        ShowZendevioAccountExists = False
+        ShowZendevioAccountExistsButInUse = False
+        ZendevioContactViewModel = Nothing
         If ZendevioContactModel Is Nothing Then
             ' DisplayMode is set before Me.ContactViewModel is assigned at 356, so the toolbar
             ' refresh in the DisplayMode setter sees the previous contact or none. The explicit
@@ -371,7 +374,7 @@ Public Class ZendevioAccessViewModel
             DisplayMode = DisplayModeEnum.EmptyRecord
 
             If ContactViewModel.Email <> "" Then
-                Dim vProxy As New ZendevioADMgrProxy
+                Using vProxy As New ZendevioADMgrProxy
                 Dim vZendevioReply = Await vProxy.GetZendevioContactModelBySignInAsync(ContactViewModel.Email)
                 If vZendevioReply.Success = False Then
                     Return vZendevioReply.ToServerReplyContext
@@ -406,6 +409,7 @@ Public Class ZendevioAccessViewModel
                         Next
                     End If
                 End If
+                End Using
             End If
         Else
             DisplayMode = DisplayModeEnum.ViewRecord
@@ -506,6 +510,7 @@ Public Class ZendevioAccessViewModel
                     Else
                         ZendevioContactViewModel = New ZendevioContactViewModel With {.ItemModelBase = vReply2.Model}
                         ContactViewModel.ZendevioContactModel = vReply2.Model
+                        ContactViewModel.ZendevioContactID = vReply2.Model.ZendevioID
 
                         ' The invite runs only after creation succeeds. Its own errors are shown
                         ' but do not stop the switch to ViewRecord.
@@ -589,7 +594,7 @@ Public Class ZendevioAccessViewModel
                     Return New CommandReplyContext(True)
 
                 Case "CreateZendevio"
-                    Dim vProxy As New ZendevioADMgrProxy
+                    Using vProxy As New ZendevioADMgrProxy
 
                     ' Creation is refused when any account already uses the contact's email, and
                     ' the screen returns to ViewRecord.
@@ -631,6 +636,7 @@ Public Class ZendevioAccessViewModel
                     DisplayMode = DisplayModeEnum.AddRecord
                     Modified = True
                     Return New CommandReplyContext(True)
+                    End Using
 
                 Case "ZendevioAdministrator"
                     ' The flag is flipped and saved at once. The button is visible only in
@@ -695,6 +701,11 @@ Public Class ZendevioAccessViewModel
         Dim vReply As ServerReplyContext = Await vActivityCollection.AddContactActivityViewModelAsync(XperiosViewModel.CurrentUserModel.UserID, vSenderMobile, vDestination, vMessageSubject,
                                                                                                           MessageContentTemplateModel.MessageContentTypeEnum.ZendevioInvitation, ContactViewModel.ID, Nothing, Nothing, vMessageContent, vCommunicationLinkType, ContactViewModel.ID, Nothing, Nothing)
 
+        If vReply.Success = False Then
+            DisplayErrorMessage("SendAsync Invitation", vReply.ErrorContext.Message, True)
+            Exit Function
+        End If
+
         ' Success is reported only after the activity list is saved.
         Dim vUpdateReply = Await vActivityCollection.UpdateListAsync(DataEnums.ObjectStateActionEnum.All)
         If vUpdateReply.Success = False Then
@@ -730,7 +741,7 @@ Public Class ZendevioAccessViewModel
         Dim vWebLink As New WebLinkModel With {.WebLink = Guid.NewGuid, .WebLinkType = vCommunicationLinkType, .WebLinkKey = ContactAssociation.ChildContactID, .WebLinkInfo = XperiosViewModel.CurrentUserModel.ContactModel.FirstName, .ExpiresDateTime = Date.Now.AddDays(28)}
         Dim vAddWLReply = Await vProxy.UpdateWebLinkModelAsync(vWebLink)
         If vAddWLReply.Success = False Then
-            DisplayErrorMessage("SendAsync Invitation", $"An email inviting {Me.ContactViewModel.DisplayName} to be a user failed due to error - {vAddWLReply.ErrorContext.Message}", True)
+            DisplayErrorMessage("SendAsync Invitation", $"An email inviting {ContactAssociation.ChildContactID_FirstName.CombineWithSpace(ContactAssociation.ChildContactID_LastName)} to be a user failed due to error - {vAddWLReply.ErrorContext.Message}", True)
             Exit Function
         End If
 
@@ -747,6 +758,11 @@ Public Class ZendevioAccessViewModel
         Dim vActivityCollection As New ContactActivityViewModelCollection(RootViewModel, Me, False) With {.ComplexViewModel = False}
         Dim vReply As ServerReplyContext = Await vActivityCollection.AddContactActivityViewModelAsync(XperiosViewModel.CurrentUserModel.UserID, vSenderMobile, vDestination, vMessageSubject,
                                                                                                           MessageContentTemplateModel.MessageContentTypeEnum.OrganisationZendevioInvitation, ContactAssociation.ChildContactID, Nothing, Nothing, vMessageContent, vCommunicationLinkType, ContactAssociation.ChildContactID, Nothing, Nothing)
+
+        If vReply.Success = False Then
+            DisplayErrorMessage("SendAsync Invitation", vReply.ErrorContext.Message, True)
+            Exit Function
+        End If
 
         Dim vUpdateReply = Await vActivityCollection.UpdateListAsync(DataEnums.ObjectStateActionEnum.All)
         If vUpdateReply.Success = False Then
