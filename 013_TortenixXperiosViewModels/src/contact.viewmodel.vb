@@ -114,7 +114,7 @@ Partial Public Class ContactViewModel
                     Return Reply1
 
                 ElseIf (Me.ContactCategory = 64) _
-                        OrElse (Me.ContactCategory = 64 + Me.ContactCategory = 2) Then
+                        OrElse (Me.ContactCategory = 64 + 2) Then
 
                     'Just a booker or just a debtor
                     Dim Reply1 = Await MyBase.DeleteAsync(RecordCardDsc, True)
@@ -153,43 +153,43 @@ Partial Public Class ContactViewModel
                 Else
                     'Check if associations need deleting / archiving first
                     Dim CanDelete As Boolean = True
-                    ' Each role is loaded before its Archive flag is read. CanDelete is reassigned
-                    ' by each role that exists, in the order written.
+                    ' Each role is loaded before its Archive flag is read. CanDelete stays True only
+                    ' when every role that exists is archived.
                     If (Me.UserViewModel IsNot Nothing) Then
                         Dim Reply2 = Await Me.UserViewModel.EnsureItemLoadedAsync
-                        CanDelete = Me.UserViewModel.Archive
+                        CanDelete = CanDelete AndAlso Me.UserViewModel.Archive
                     End If
                     If (Me.BookerViewModel IsNot Nothing) Then
                         Dim Reply2 = Await Me.BookerViewModel.EnsureItemLoadedAsync
-                        CanDelete = Me.BookerViewModel.Archive
+                        CanDelete = CanDelete AndAlso Me.BookerViewModel.Archive
                     End If
                     If (Me.DebtorViewModel IsNot Nothing) Then
                         Dim Reply2 = Await Me.DebtorViewModel.EnsureItemLoadedAsync
-                        CanDelete = Me.DebtorViewModel.Archive
+                        CanDelete = CanDelete AndAlso Me.DebtorViewModel.Archive
                     End If
                     If (Me.PupilViewModel IsNot Nothing) Then
                         Dim Reply2 = Await Me.PupilViewModel.EnsureItemLoadedAsync
-                        CanDelete = Me.PupilViewModel.Archive
+                        CanDelete = CanDelete AndAlso Me.PupilViewModel.Archive
                     End If
                     If (Me.TeacherViewModel IsNot Nothing) Then
                         Dim Reply2 = Await Me.TeacherViewModel.EnsureItemLoadedAsync
-                        CanDelete = Me.TeacherViewModel.Archive
+                        CanDelete = CanDelete AndAlso Me.TeacherViewModel.Archive
                     End If
                     If (Me.RepairerViewModel IsNot Nothing) Then
                         Dim Reply2 = Await Me.RepairerViewModel.EnsureItemLoadedAsync
-                        CanDelete = Me.RepairerViewModel.Archive
+                        CanDelete = CanDelete AndAlso Me.RepairerViewModel.Archive
                     End If
                     If (Me.CustomerViewModel IsNot Nothing) Then
                         Dim Reply2 = Await Me.CustomerViewModel.EnsureItemLoadedAsync
-                        CanDelete = Me.CustomerViewModel.Archive
+                        CanDelete = CanDelete AndAlso Me.CustomerViewModel.Archive
                     End If
                     If (Me.SchoolViewModel IsNot Nothing) Then
                         Dim Reply2 = Await Me.SchoolViewModel.EnsureItemLoadedAsync
-                        CanDelete = Me.SchoolViewModel.Archive
+                        CanDelete = CanDelete AndAlso Me.SchoolViewModel.Archive
                     End If
                     If (Me.CentreViewModel IsNot Nothing) Then
                         Dim Reply2 = Await Me.CentreViewModel.EnsureItemLoadedAsync
-                        CanDelete = Me.CentreViewModel.Archive
+                        CanDelete = CanDelete AndAlso Me.CentreViewModel.Archive
                     End If
 
                     ' Nothing has been deleted at this point. The user is told to clear the roles
