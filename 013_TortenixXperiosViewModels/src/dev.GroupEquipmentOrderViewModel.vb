@@ -430,9 +430,9 @@ Partial Public Class GroupEquipmentOrderViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return CDate("01-Jan-2000")
             Else
-                ' The ?. expression is a Date?, while the property returns a plain Date. The
-                ' implicit narrowing relies on Option Strict Off at the top of the file.
-                Return GroupMemberID_GroupMemberLK?.ApplicationDateTime
+                ' The ?. expression is a Date?, while the property returns a plain Date. A missing
+                ' value falls back to the default Date.
+                Return If(GroupMemberID_GroupMemberLK?.ApplicationDateTime, Date.MinValue)
             End If
         End Get
     End Property
@@ -871,9 +871,9 @@ Partial Public Class GroupEquipmentOrderViewModel
                 ' the designer's edit mode.
                 Return 1
             Else
-                ' The ?. expression is a Decimal?, while the property returns a plain Decimal. The
-                ' implicit narrowing relies on Option Strict Off.
-                Return GroupMemberID_GroupMemberLK?.Bursary1Amt
+                ' The ?. expression is a Decimal?, while the property returns a plain Decimal. A
+                ' missing value falls back to 0.
+                Return If(GroupMemberID_GroupMemberLK?.Bursary1Amt, 0D)
             End If
         End Get
     End Property
