@@ -332,7 +332,7 @@ Partial Public Class PupilActivityViewModelCollection
 
             ServiceTypeID = ServiceTypeEnum.Event
 
-            With CType(PupilActivityViewModel, HireViewModel)
+            With CType(PupilActivityViewModel, EventDelegateViewModel)
 
                 Dim ContactMode As Boolean = .ServiceType_ServiceTypeLK.SendWithdrawalEmail
                 EnquiryTelNo = .ServiceType_ServiceTypeLK.EnquiryTelNo
