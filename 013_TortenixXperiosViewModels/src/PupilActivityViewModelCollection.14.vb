@@ -94,7 +94,7 @@ Partial Public Class PupilActivityViewModelCollection
         End If
 
         If ServiceTypeCategorySet = Models.ServiceTypeModel.ServiceTypeCategorySetEnum.Pupil OrElse ServiceTypeCategorySet = Models.ServiceTypeModel.ServiceTypeCategorySetEnum.Study Then
-            Me.ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "AcceptMember", .ToolBarToolTip = XperiosLanguage.GetLanguageString("AcceptMember", "Accept Member"), .ButtonPath = "AcceptContact", .ToolBarItemVisibleAction = Function() Me.ShowToolBarTool("AcceptMember")})
+            If ServiceTypeCategorySet <> Models.ServiceTypeModel.ServiceTypeCategorySetEnum.Pupil Then Me.ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "AcceptMember", .ToolBarToolTip = XperiosLanguage.GetLanguageString("AcceptMember", "Accept Member"), .ButtonPath = "AcceptContact", .ToolBarItemVisibleAction = Function() Me.ShowToolBarTool("AcceptMember")})
             Me.ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "EditStudyDetail", .ToolBarToolTip = "Edit Study Detail", .ButtonPath = "EditRecord", .ToolBarItemVisibleAction = Function() Me.ShowToolBarTool("EditStudyDetail")})
             Me.ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "PublishStudy", .ToolBarToolTip = "Publish Study Offer", .ButtonPath = "Publish", .ToolBarItemVisibleAction = Function() Me.ShowToolBarTool("PublishStudy")})
         End If
