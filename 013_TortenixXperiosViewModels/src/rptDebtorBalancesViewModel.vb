@@ -130,7 +130,7 @@ Public Class rptDebtorBalancesViewModel
     End Get
     Set(ByVal value As Boolean)
       If ChangePropertyValue(Of Boolean)(m_OutstandingInvoicesAnalysis, value) Then
-        RaisePropertyChanged("OutstandingInvoicesAnalysis")
+        RaisePropertyChanged("OutstandingInvoicesDetailed")
         If OutstandingInvoicesDetailed = True Or OutstandingInvoices = True Then
           IncludeScheduledDebtVisible = True
         Else
