@@ -223,7 +223,7 @@ Public Class rptEventPupilListViewModel
             End If
         End Set
     End Property
-    Private m_ShowIncludeEvaluating As Boolean
+    Private m_ShowIncludeEvaluating As Boolean = True
     ''' <summary>
     ''' No logic of its own; only the IncludeAll and ShowIncludeOptions setters drive it.
     ''' </summary>
