@@ -20,7 +20,7 @@ Public Class AzureSettings
         Dim props As New Dictionary(Of String, Object)()
         ' Reads every public static property. Properties that are not set are written as JSON
         ' null.
-        For Each prop As System.Reflection.PropertyInfo In GetType(XperiosSettings).GetProperties(Reflection.BindingFlags.Static Or Reflection.BindingFlags.Public)
+        For Each prop As System.Reflection.PropertyInfo In GetType(AzureSettings).GetProperties(Reflection.BindingFlags.Static Or Reflection.BindingFlags.Public)
             Dim value As Object = prop.GetValue(Nothing)
             props.Add(prop.Name, value)
         Next
