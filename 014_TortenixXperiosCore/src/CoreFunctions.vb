@@ -112,7 +112,7 @@ Public Class CoreFunctions
   End Function
 
   Public Shared Function Plural(ByVal Name As String) As String
-    If Name.EndsWith("y") Then
+    If Name.EndsWith("y") AndAlso (Name.Length < 2 OrElse "aeiouAEIOU".IndexOf(Name(Name.Length - 2)) < 0) Then
       Return Name.Substring(0, Name.Length - 1) & "ies"
 
     Else
@@ -242,7 +242,7 @@ Public Class CoreFunctions
 
   Public Shared Function Chr(Character As Integer) As String
     Dim b As Byte() = BitConverter.GetBytes(Character)
-    Return System.Text.ASCIIEncoding.ASCII.GetString(b)
+    Return System.Text.ASCIIEncoding.ASCII.GetString(b, 0, 1)
   End Function
 
 
@@ -382,7 +382,7 @@ Public Class CoreFunctions
         Return System.Text.RegularExpressions.Regex.IsMatch(PostCode, pattern)
 
       Case Else
-        Dim pattern As String = "(GIR 0AA)|((([A-Z-[QVX]][0-9][0-9]?)|(([A-Z-[QVX]][A-Z-[IJZ]][0-9][0-9]?)|(([A-Z-[QVX]][0-9][A-HJKPSTUW])|([A-Z-[QVX]][A-Z-[IJZ]][0-9][ABEHMNPRVWXY])))) [0-9][A-Z-[CIKMOV]]{2})"
+        Dim pattern As String = "^((GIR 0AA)|((([A-Z-[QVX]][0-9][0-9]?)|(([A-Z-[QVX]][A-Z-[IJZ]][0-9][0-9]?)|(([A-Z-[QVX]][0-9][A-HJKPSTUW])|([A-Z-[QVX]][A-Z-[IJZ]][0-9][ABEHMNPRVWXY])))) [0-9][A-Z-[CIKMOV]]{2}))$"
         Return System.Text.RegularExpressions.Regex.IsMatch(PostCode, pattern)
 
     End Select
