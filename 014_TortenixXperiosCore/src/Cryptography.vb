@@ -14,9 +14,10 @@ Public Class Cryptography : Implements IDisposable
   Function EncryptData(plaintext As String) As String
     Dim encrypted As Byte() = Encoding.UTF8.GetBytes(plaintext)
     Dim textStreamed As MemoryStream = New MemoryStream()
-    Dim encryptStream As CryptoStream = New CryptoStream(textStreamed, Aes.CreateEncryptor(), CryptoStreamMode.Write)
-    encryptStream.Write(encrypted, 0, encrypted.Length)
-    encryptStream.FlushFinalBlock()
+    Using encryptor As ICryptoTransform = Aes.CreateEncryptor(), encryptStream As CryptoStream = New CryptoStream(textStreamed, encryptor, CryptoStreamMode.Write)
+      encryptStream.Write(encrypted, 0, encrypted.Length)
+      encryptStream.FlushFinalBlock()
+    End Using
     Return Convert.ToBase64String(textStreamed.ToArray())
   End Function
 
@@ -25,10 +26,11 @@ Public Class Cryptography : Implements IDisposable
     Try
       Dim encrypted As Byte() = Convert.FromBase64String(encryptedtext)
       Dim textStreamed As MemoryStream = New MemoryStream
-      Dim decryptStream As CryptoStream = New CryptoStream(textStreamed, Aes.CreateDecryptor(), CryptoStreamMode.Write)
+      Using decryptor As ICryptoTransform = Aes.CreateDecryptor(), decryptStream As CryptoStream = New CryptoStream(textStreamed, decryptor, CryptoStreamMode.Write)
 
-      decryptStream.Write(encrypted, 0, encrypted.Length)
-      decryptStream.FlushFinalBlock()
+        decryptStream.Write(encrypted, 0, encrypted.Length)
+        decryptStream.FlushFinalBlock()
+      End Using
 
       Dim result As String = Encoding.UTF8.GetString(textStreamed.ToArray)
       Return result
