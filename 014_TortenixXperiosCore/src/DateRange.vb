@@ -12,12 +12,12 @@ Public Class DateRange
         EndDateTime = EndDate
     End Sub
     ''' <summary>
-    ''' Keeps the span between start and end but restarts at today's month and day in the given
-    ''' year, at midnight. Run on 29 February with a non-leap year, it throws.
+    ''' Keeps the span between start and end but restarts at the start's own month and day in the given
+    ''' year, at midnight. A 29 February start becomes 28 February in a non-leap year.
     ''' </summary>
     Public Sub MoveToYear(AcademicYearNo As Integer)
         Dim OffsetDate As TimeSpan = EndDateTime - StartDateRange
-        StartDateRange = New DateTime(AcademicYearNo, Date.Now.Month, Date.Now.Day)
+        StartDateRange = StartDateRange.Date.AddYears(AcademicYearNo - StartDateRange.Year)
         EndDateTime = StartDateRange + OffsetDate
     End Sub
 End Class
