@@ -224,9 +224,14 @@ Public Class ServerReplyContext
                                     ByVal ServerReplyContext As ServerReplyContext,
                                     Optional ByVal ResultInformation As String = "") Implements IServerReplyContext.SetError
         Me.Success = False
-        ' Shares the source's ErrorContext, so later edits show in both. It is Nothing if the
-        ' source held no error.
-        Me.ErrorContext = ServerReplyContext.ErrorContext
+        ' Shares the source's ErrorContext, so later edits show in both, the Title included. A
+        ' new one is made if the source held no error.
+        If ServerReplyContext.ErrorContext Is Nothing Then
+            Me.ErrorContext = New ErrorContext("")
+        Else
+            Me.ErrorContext = ServerReplyContext.ErrorContext
+        End If
+        Me.ErrorContext.Title = ErrorTitle
 
         Me.ResultInformation = ResultInformation
     End Sub
