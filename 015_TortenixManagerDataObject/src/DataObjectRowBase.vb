@@ -232,7 +232,7 @@ Public MustInherit Class DataObjectRowBase
     ''' </summary>
     Public Overridable Function CompareTo(obj As Object) As Integer Implements IComparable.CompareTo
 
-        Return CompareTo(obj)
+        Return String.Compare(Me.ToString, Convert.ToString(obj))
     End Function
 
 
