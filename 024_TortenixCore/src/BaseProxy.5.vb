@@ -57,7 +57,7 @@ Partial Public MustInherit Class BaseProxy
 									Case Is = Nothing, ""
 										' An empty body falls back to the status number and name,
 										' for example "Http Error 500 - InternalServerError".
-										CR.ErrorContext = New ErrorContext("Http Error " & ReplyMessage.StatusCode & " - " & ReplyMessage.StatusCode.ToString, "", "") With {.AdditionalInformation = ReplyMessage.RequestMessage.ToString, .MethodName = Path}
+										CR.ErrorContext = New ErrorContext("Http Error " & ReplyMessage.StatusCode & " - " & ReplyMessage.StatusCode.ToString, "", "") With {.AdditionalInformation = ReplyMessage.RequestMessage.Method.ToString & " " & ReplyMessage.RequestMessage.RequestUri.ToString, .MethodName = Path}
 									Case Else
 										' A non-JSON error body throws here, and the outer Catch
 										' turns it into a fatal error.
@@ -112,7 +112,7 @@ Partial Public MustInherit Class BaseProxy
 					RequestMessage.Headers.Add("APIKey", GetAPIKey())
 					If ZendevioID IsNot Nothing Then RequestMessage.Headers.Add("ZendevioID", ZendevioID.ToString)
 					RequestMessage.Content = New StringContent(BodyString, Encoding.UTF8, "application/json")
-					Dim ReplyMessage = Await (Await GetHttpClient).SendAsync(RequestMessage).ConfigureAwait(False)
+					Using ReplyMessage = Await (Await GetHttpClient).SendAsync(RequestMessage).ConfigureAwait(False)
 					If ReplyMessage.IsSuccessStatusCode() Then
 						Dim ReplyString As String = Await ReplyMessage.Content.ReadAsStringAsync.ConfigureAwait(False)
 						CR = JsonConvert.DeserializeObject(Of ServerReplyContext)(ReplyString)
@@ -124,7 +124,7 @@ Partial Public MustInherit Class BaseProxy
 							Dim ReplyString As String = Await ReplyMessage.Content.ReadAsStringAsync.ConfigureAwait(False)
 							Select Case ReplyString
 								Case Is = Nothing, ""
-									CR.ErrorContext = New ErrorContext("Http Error " & ReplyMessage.StatusCode & " - " & ReplyMessage.StatusCode.ToString, "", "") With {.AdditionalInformation = ReplyMessage.RequestMessage.ToString, .MethodName = Path}
+									CR.ErrorContext = New ErrorContext("Http Error " & ReplyMessage.StatusCode & " - " & ReplyMessage.StatusCode.ToString, "", "") With {.AdditionalInformation = ReplyMessage.RequestMessage.Method.ToString & " " & ReplyMessage.RequestMessage.RequestUri.ToString, .MethodName = Path}
 								Case Else
 									Dim MyError = JsonConvert.DeserializeObject(ReplyString)
 									Try
@@ -132,11 +132,12 @@ Partial Public MustInherit Class BaseProxy
 									Catch ex As Exception
 										CR.ErrorContext = New ErrorContext("HTTP Response Error", "", "") With {.MethodName = Path}
 									End Try
-									Exit For
 							End Select
+							Exit For
 
 						End If
 					End If
+					End Using
 				End Using
 			Catch ex As Exception
 				CR.SetFatalError(Api, ex, Api, Path)
@@ -195,7 +196,7 @@ Partial Public MustInherit Class BaseProxy
 							CR.Success = False
 							Dim ReplyString As String = Await ReplyMessage.Content.ReadAsStringAsync.ConfigureAwait(False)
 							If String.IsNullOrEmpty(ReplyString) Then
-								CR.ErrorContext = New ErrorContext("Http Error " & ReplyMessage.StatusCode & " - " & ReplyMessage.StatusCode.ToString, "", "") With {.AdditionalInformation = ReplyMessage.RequestMessage.ToString, .MethodName = Path}
+								CR.ErrorContext = New ErrorContext("Http Error " & ReplyMessage.StatusCode & " - " & ReplyMessage.StatusCode.ToString, "", "") With {.AdditionalInformation = ReplyMessage.RequestMessage.Method.ToString & " " & ReplyMessage.RequestMessage.RequestUri.ToString, .MethodName = Path}
 							Else
 								Dim MyError = JsonConvert.DeserializeObject(ReplyString)
 								CR.ErrorContext = New ErrorContext(JsonConvert.SerializeObject(MyError, Formatting.Indented), "", "") With {.MethodName = Path}
