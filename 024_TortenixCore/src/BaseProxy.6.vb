@@ -20,7 +20,7 @@ Partial Public MustInherit Class BaseProxy
 		Dim vConnectionCheck = Await CheckConnectionAsync()
 
 		If (Not vConnectionCheck.Success) Then
-			sRC.SetNoConnection($"{ObjectName}/Update{ObjectName}List", vConnectionCheck)
+			sRC.SetNoConnection($"{ObjectName}/Update{ObjectName}", vConnectionCheck)
 			Return sRC
 		End If
 
@@ -68,7 +68,7 @@ Partial Public MustInherit Class BaseProxy
 									' An empty body gives a message built from the status
 									' code, e.g. "Http Error 404 - NotFound".
 									sRC.ErrorContext = New ErrorContext("Http Error " & response.StatusCode & " - " & response.StatusCode.ToString, "",
-										"") With {.AdditionalInformation = response.RequestMessage.ToString, .MethodName = vUrl}
+										"") With {.AdditionalInformation = response.RequestMessage.Method.ToString & " " & response.RequestMessage.RequestUri.ToString, .MethodName = vUrl}
 								Else
 									' The body is parsed and then indented again for a
 									' readable message. A body that is not JSON throws here
@@ -146,7 +146,7 @@ Partial Public MustInherit Class BaseProxy
 
 								If textResult Is Nothing OrElse textResult = "" Then
 									sRC.ErrorContext = New ErrorContext("Http Error " & response.StatusCode & " - " & response.StatusCode.ToString, "",
-									"") With {.AdditionalInformation = response.RequestMessage.ToString, .MethodName = vUrl}
+									"") With {.AdditionalInformation = response.RequestMessage.Method.ToString & " " & response.RequestMessage.RequestUri.ToString, .MethodName = vUrl}
 								Else
 									Dim jsonDAta = JsonConvert.DeserializeObject(textResult)
 									sRC.ErrorContext = New ErrorContext(JsonConvert.SerializeObject(jsonDAta, Formatting.Indented), "",
