@@ -54,7 +54,7 @@ Partial Public MustInherit Class BaseProxy
                             ' 404 gives "Http Error 404 - NotFound".
                             If resultString Is Nothing OrElse resultString = "" Then
                                 srclrc.ErrorContext = New ErrorContext("Http Error " & CInt(response.StatusCode) & " - " & response.StatusCode.ToString(), "", "") With {
-                                    .AdditionalInformation = response.RequestMessage.ToString(), .MethodName = LookupQuery
+                                    .AdditionalInformation = response.RequestMessage.Method.ToString() & " " & LookupQuery, .MethodName = LookupQuery
                                 }
                             Else
                                 ' A body that is not valid JSON makes this throw, and the Catch
