@@ -142,7 +142,7 @@ Partial Public MustInherit Class BaseProxy
                             If errorString Is Nothing OrElse errorString = "" Then
                                 ' For an empty body, report the status number and name, for
                                 ' example "Http Error 404 - NotFound".
-                                result.ErrorContext = New ErrorContext("Http Error " & response.StatusCode & " - " & response.StatusCode.ToString(), "", "") With {.AdditionalInformation = response.RequestMessage.ToString(), .MethodName = url}
+                                result.ErrorContext = New ErrorContext("Http Error " & response.StatusCode & " - " & response.StatusCode.ToString(), "", "") With {.AdditionalInformation = response.RequestMessage.Method.ToString() & " " & response.RequestMessage.RequestUri.ToString(), .MethodName = url}
                             Else
                                 ' Parsing and re-serializing indents the JSON body. A body that is
                                 ' not JSON throws here, lands in the Catch and is retried.
@@ -211,7 +211,7 @@ Partial Public MustInherit Class BaseProxy
                             result.Success = False
                             Dim errorString = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
                             If errorString Is Nothing OrElse errorString = "" Then
-                                result.ErrorContext = New ErrorContext("Http Error " & response.StatusCode & " - " & response.StatusCode.ToString(), "", "") With {.AdditionalInformation = response.RequestMessage.ToString(), .MethodName = url}
+                                result.ErrorContext = New ErrorContext("Http Error " & response.StatusCode & " - " & response.StatusCode.ToString(), "", "") With {.AdditionalInformation = response.RequestMessage.Method.ToString() & " " & response.RequestMessage.RequestUri.ToString(), .MethodName = url}
                             Else
                                 Dim anyObj = JsonConvert.DeserializeObject(errorString)
                                 result.ErrorContext = New ErrorContext(JsonConvert.SerializeObject(anyObj, Formatting.Indented), "", "") With {.MethodName = url}
