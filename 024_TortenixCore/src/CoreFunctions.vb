@@ -77,7 +77,7 @@ Public Class CoreFunctions
   ''' <param name="Name"></param>
   ''' <returns></returns>
   Public Shared Function Plural(ByVal Name As String)
-    If Name.EndsWith("y") Then
+    If Name.EndsWith("y") AndAlso (Name.Length < 2 OrElse "aeiouAEIOU".IndexOf(Name(Name.Length - 2)) < 0) Then
       Return Name.Substring(0, Name.Length - 1) & "ies"
     Else
       Return Name & "s"
@@ -387,7 +387,7 @@ Public Class CoreFunctions
           "(?:^[AC-FHKNPRTV-Y][0-9]{2}|D6W)[ -]?[0-9AC-FHKNPRTV-Y]{4}$")
       Case Else
         Return System.Text.RegularExpressions.Regex.IsMatch(PostCode,
-          "(GIR 0AA)|((([A-Z-[QVX]][0-9][0-9]?)|(([A-Z-[QVX]][A-Z-[IJZ]][0-9][0-9]?)|(([A-Z-[QVX]][0-9][A-HJKPSTUW])|([A-Z-[QVX]][A-Z-[IJZ]][0-9][ABEHMNPRVWXY])))) [0-9][A-Z-[CIKMOV]]{2})")
+          "^(?:(GIR 0AA)|((([A-Z-[QVX]][0-9][0-9]?)|(([A-Z-[QVX]][A-Z-[IJZ]][0-9][0-9]?)|(([A-Z-[QVX]][0-9][A-HJKPSTUW])|([A-Z-[QVX]][A-Z-[IJZ]][0-9][ABEHMNPRVWXY])))) [0-9][A-Z-[CIKMOV]]{2}))$")
     End Select
   End Function
 
