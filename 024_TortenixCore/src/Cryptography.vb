@@ -19,10 +19,12 @@ Public Class Cryptography
   End Sub
 
   Private Function TruncateHash(ByVal key As String, ByVal length As Integer) As Byte()
-    Dim sha1 As SHA1CryptoServiceProvider = New SHA1CryptoServiceProvider
-    ' Hash the key. 
-    Dim keyBytes() As Byte = System.Text.Encoding.Unicode.GetBytes(key)
-    Dim hash() As Byte = sha1.ComputeHash(keyBytes)
+    Dim hash() As Byte
+    Using sha1 As SHA1CryptoServiceProvider = New SHA1CryptoServiceProvider
+      ' Hash the key. 
+      Dim keyBytes() As Byte = System.Text.Encoding.Unicode.GetBytes(key)
+      hash = sha1.ComputeHash(keyBytes)
+    End Using
     ' Truncate or pad the hash. 
     ReDim Preserve hash(length - 1)
     Return hash
@@ -34,12 +36,13 @@ Public Class Cryptography
     ' Create the stream.
     Dim ms As System.IO.MemoryStream = New System.IO.MemoryStream()
     ' Create the encoder to write to the stream.
-    Dim encStream As CryptoStream = New CryptoStream(ms, TripleDes.CreateEncryptor(), System.Security.Cryptography.CryptoStreamMode.Write)
-    ' Use the crypto stream to write the byte array to the stream.
-    encStream.Write(plaintextBytes, 0, plaintextBytes.Length)
-    encStream.FlushFinalBlock()
-    ' Convert the encrypted stream to a printable string. 
-    Return Convert.ToBase64String(ms.ToArray)
+    Using encryptor As ICryptoTransform = TripleDes.CreateEncryptor(), encStream As CryptoStream = New CryptoStream(ms, encryptor, System.Security.Cryptography.CryptoStreamMode.Write)
+      ' Use the crypto stream to write the byte array to the stream.
+      encStream.Write(plaintextBytes, 0, plaintextBytes.Length)
+      encStream.FlushFinalBlock()
+      ' Convert the encrypted stream to a printable string. 
+      Return Convert.ToBase64String(ms.ToArray)
+    End Using
   End Function
 
   Public Function DecryptData(ByVal encryptedtext As String) As String
@@ -51,12 +54,13 @@ Public Class Cryptography
     ' Create the stream.
     Dim ms As System.IO.MemoryStream = New System.IO.MemoryStream()
     ' Create the decoder to write to the stream.
-    Dim decStream As CryptoStream = New CryptoStream(ms, (TripleDes).CreateDecryptor(), CryptoStreamMode.Write)
-    ' Use the crypto stream to write the byte array to the stream.
-    decStream.Write(encryptedBytes, 0, encryptedBytes.Length)
-    decStream.FlushFinalBlock()
-    ' Convert the plaintext stream to a string. 
-    Return System.Text.Encoding.Unicode.GetString(ms.ToArray)
+    Using decryptor As ICryptoTransform = (TripleDes).CreateDecryptor(), decStream As CryptoStream = New CryptoStream(ms, decryptor, CryptoStreamMode.Write)
+      ' Use the crypto stream to write the byte array to the stream.
+      decStream.Write(encryptedBytes, 0, encryptedBytes.Length)
+      decStream.FlushFinalBlock()
+      ' Convert the plaintext stream to a string. 
+      Return System.Text.Encoding.Unicode.GetString(ms.ToArray)
+    End Using
   End Function
 
 #Region "IDisposable Support"
