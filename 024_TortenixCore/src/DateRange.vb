@@ -37,7 +37,7 @@ Public Class DateRange
 
     DATasSpan = EndDateTime - StartDateRange
 
-    StartDateRange = New Date(AcademicYearNo, System.DateTime.Now.Month, System.DateTime.Now.Day)
+    StartDateRange = StartDateRange.Date.AddYears(AcademicYearNo - StartDateRange.Year)
     EndDateTime = StartDateRange + DATasSpan
   End Sub
 End Class
