@@ -16,18 +16,26 @@ Module mdlTortenix
 			' The current process matches its own name, so a count above one means another copy
 			' runs under this user.
 			For Each xProcess As System.Diagnostics.Process In System.Diagnostics.Process.GetProcessesByName(System.Diagnostics.Process.GetCurrentProcess.ProcessName)
-				If xProcess.MainModule.ModuleName = "Tortenix.vshost.exe" Then Continue For
+				' A process whose main module cannot be read is not the hosting process, so the
+				' owner check below still applies to it.
+				Try
+					If xProcess.MainModule.ModuleName = "Tortenix.vshost.exe" Then Continue For
+				Catch moduleEx As Exception
+				End Try
 				Dim Query As New ObjectQuery("Select * from Win32_Process Where ProcessID = '" & xProcess.Id & "'")
-				Dim Search As New ManagementObjectSearcher(Query)
-				Dim MO As ManagementObject
 				Dim sOwner As String = ""
-				For Each MO In Search.Get()
-					Dim methodArgs(1) As String
-					' GetOwner fills the first array slot with the owner's user name and the
-					' second with the domain.
-					MO.InvokeMethod("GetOwner", methodArgs)
-					sOwner = methodArgs(0)
-				Next MO
+				Using Search As New ManagementObjectSearcher(Query)
+					Using Results As ManagementObjectCollection = Search.Get()
+						Dim MO As ManagementObject
+						For Each MO In Results
+							Dim methodArgs(1) As String
+							' GetOwner fills the first array slot with the owner's user name and the
+							' second with the domain.
+							MO.InvokeMethod("GetOwner", methodArgs)
+							sOwner = methodArgs(0)
+						Next MO
+					End Using
+				End Using
 				If sOwner = Environment.UserName Then i += 1
 			Next xProcess
 			If i > 1 Then
