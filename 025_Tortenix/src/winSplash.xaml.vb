@@ -118,7 +118,8 @@ Public Class winSplash
             Bootstrapper.LogFileWriter = New IO.StreamWriter(IO.Path.Combine(LogFolder, String.Format("Xperios_{0:yyMMddHHmmss}.log", Now)))
             Bootstrapper.LogFileWriter.WriteLine(Now.ToString & " - Starting")
         Catch ex As Exception
-            ' Ignore
+            ' Logging continues to a writer that discards its output
+            Bootstrapper.LogFileWriter = New IO.StreamWriter(IO.Stream.Null)
         End Try
         Bootstrapper.LogFileWriter.Flush()
 
@@ -263,6 +264,7 @@ Public Class winSplash
                      '       2. Attempt to connect to the assumed database, if successful then go to the console screen.
                      Select Case XperiosViewModel.DatabaseManagerViewModel.DatabaseConnections.Count
                          Case 1
+                             Try
                              ' Attempt to connect to the only existing database
                              Dim ServerReply = Await XperiosViewModel.DatabaseManagerViewModel.ValidateDataConnectionAsync.ConfigureAwait(False)
                              ' Check if connection succeeded
@@ -276,7 +278,14 @@ Public Class winSplash
                              Else
                                  ' Connection made
                                  ServerReply = Await XperiosViewModel.ConsoleViewModel.InitialiseConsoleViewModelAsync
+                                 If Not ServerReply.Success Then
+                                     Dispatcher.Invoke(Sub() Call New PlatformHelper().WPF_DisplayErrorMessage("Start Console", ServerReply.ErrorContext, False))
+                                 End If
                              End If
+                             Catch ex As Exception
+                                 Dispatcher.Invoke(Sub() DialogResult = False)
+                                 Exit Function
+                             End Try
 
                          Case > 1
                              Xperios.ViewModels.XperiosViewModel.ConsoleViewModel.DisplayMode = ConsoleViewDisplayModeEnum.SelectDatabase
