@@ -39,11 +39,11 @@ Public Class CheckBoxExtension
         "UseYesNoValue", GetType(Boolean), GetType(CheckBoxExtension), New PropertyMetadata(True, AddressOf UseYesNoChanged))
 
     Public Shared Function GetUseYesNoValue(o As DependencyObject) As String
-        Return DirectCast(o.GetValue(UseYesNoValueProperty), String)
+        Return CStr(o.GetValue(UseYesNoValueProperty))
     End Function
 
     Public Shared Sub SetUseYesNoValue(o As DependencyObject, value As String)
-        o.SetValue(UseYesNoValueProperty, value)
+        o.SetValue(UseYesNoValueProperty, CBool(value))
     End Sub
     ''' <summary>
     ''' Setting the flag to True replaces both values with Yes/No. Setting it to False leaves the
@@ -65,11 +65,11 @@ Public Class CheckBoxExtension
         "UseTrueFalseValue", GetType(Boolean), GetType(CheckBoxExtension), New PropertyMetadata(False, AddressOf UseTrueFalseChanged))
 
     Public Shared Function GetUseTrueFalseValue(o As DependencyObject) As String
-        Return DirectCast(o.GetValue(UseTrueFalseValueProperty), String)
+        Return CStr(o.GetValue(UseTrueFalseValueProperty))
     End Function
 
     Public Shared Sub SetUseTrueFalseValue(o As DependencyObject, value As String)
-        o.SetValue(UseTrueFalseValueProperty, value)
+        o.SetValue(UseTrueFalseValueProperty, CBool(value))
     End Sub
     ''' <summary>
     ''' Setting the flag to True replaces both values with True/False. Setting it to False changes
@@ -87,11 +87,11 @@ Public Class CheckBoxExtension
         "UseOnOffValue", GetType(Boolean), GetType(CheckBoxExtension), New PropertyMetadata(False, AddressOf UseOnOffChanged))
 
     Public Shared Function GetUseOnOffValue(o As DependencyObject) As String
-        Return DirectCast(o.GetValue(UseOnOffValueProperty), String)
+        Return CStr(o.GetValue(UseOnOffValueProperty))
     End Function
 
     Public Shared Sub SetUseOnOffValue(o As DependencyObject, value As String)
-        o.SetValue(UseOnOffValueProperty, value)
+        o.SetValue(UseOnOffValueProperty, CBool(value))
     End Sub
     ''' <summary>
     ''' Setting the flag to True replaces both values with On/Off. Setting it to False changes
