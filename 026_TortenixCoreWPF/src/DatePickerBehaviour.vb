@@ -12,14 +12,14 @@ Public Class DatePickerBehaviour
     ''' Manages the hooking in of a ICommand implementation when mapped to a DatePicker
     ''' </summary>
     Public Shared ReadOnly DateChangedCommand As DependencyProperty = _
-        EventBehaviourFactory.CreateCommandExecutionEventBehaviour(DatePicker.KeyUpEvent, _
+        EventBehaviourFactory.CreateCommandExecutionEventBehaviour(DatePicker.SelectedDateChangedEvent, _
     "DateChangedCommand", GetType(DatePickerBehaviour))
     #End Region
 
     #Region " Public Static Getters and Setters "
     ''' <summary>
-    ''' The command is bound to KeyUpEvent, so it runs on each key release in the picker. A date
-    ''' chosen with the mouse raises no key event.
+    ''' The command is bound to SelectedDateChangedEvent, so it runs whenever the selected date
+    ''' changes, whether chosen with the mouse or the keyboard.
     ''' </summary>
     Public Shared Sub SetDateChangedCommand(ByVal o As DependencyObject, ByVal value As ICommand)
         o.SetValue(DateChangedCommand, value)
