@@ -7,11 +7,11 @@ Partial Public Class DialogContainerView : Inherits DisplayPanelChildBaseView
 		InitializeComponent()
 	End Sub
 	''' <summary>
-	''' Content is assigned only when called on the dispatcher's own thread.
+	''' Content is always assigned on the dispatcher's own thread.
 	''' </summary>
 	Public Sub SetContent(ViewModel As UserControl)
 		If Me.Dispatcher IsNot Nothing AndAlso Me.Dispatcher.CheckAccess = False Then
-			Me.Dispatcher.Invoke(Sub() Me.SetDataContext(ViewModel))
+			Me.Dispatcher.Invoke(Sub() Me.SetContent(ViewModel))
 			Return
 		End If
 		DialogContentControl.Content = ViewModel
