@@ -167,7 +167,7 @@ Public Class EnumMatchToBooleanConverter
     Implements IValueConverter
     Public Function Convert(ByVal value As Object, ByVal targetType As Type, ByVal parameter As Object, ByVal culture As CultureInfo) As Object Implements IValueConverter.Convert
         If value Is Nothing OrElse parameter Is Nothing Then Return False
-        Dim checkValue As String = CStr(value)
+        Dim checkValue As String = value.ToString()
         Dim targetValue As String = parameter.ToString()
         ' The comparison ignores case and uses invariant culture. A null value or parameter gives
         ' False.
@@ -321,7 +321,7 @@ Public Class IconFromStringConverter
         ' and the content font serves as the fallback typeface.
         If targetType Is GetType(Geometry) Then
             Return New FormattedText(
-                strIconString,
+                If(strIconString, String.Empty),
                 CultureInfo.CurrentUICulture,
                 FlowDirection.LeftToRight,
                 New Typeface(
