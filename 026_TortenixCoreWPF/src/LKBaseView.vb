@@ -55,7 +55,7 @@ Public Class LKBaseView : Inherits UserControlBaseView
         Try
             For Each resourceDic As ResourceDictionary In Resources.MergedDictionaries
                 For Each ResourceKey As Object In resourceDic.Keys
-                    If ResourceKey = ResourceName Then
+                    If TypeOf ResourceKey Is String AndAlso DirectCast(ResourceKey, String) = ResourceName Then
                         ReturnValue = resourceDic(ResourceKey)
                         Return ReturnValue
                     End If
