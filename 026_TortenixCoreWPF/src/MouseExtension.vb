@@ -6,11 +6,20 @@ Imports System.Windows
 Public Class MouseExtension
     Public Shared ReadOnly MouseExtensionCommandProperty As DependencyProperty = DependencyProperty.RegisterAttached("MouseExtensionCommand", GetType(System.Windows.Input.ICommand), GetType(MouseExtension), New FrameworkPropertyMetadata(AddressOf MouseExtensionCommandChanged))
     ''' <summary>
-    ''' Fires on every change of the command value. Each call subscribes the handlers again, and a
-    ''' non-FrameworkElement target throws on the cast.
+    ''' Fires on every change of the command value. Each call removes and subscribes the handlers again,
+    ''' so they stay attached once, and a non-FrameworkElement target throws on the cast.
     ''' </summary>
     Private Shared Sub MouseExtensionCommandChanged(ByVal d As DependencyObject, ByVal e As DependencyPropertyChangedEventArgs)
         Dim element = CType(d, FrameworkElement)
+        RemoveHandler element.MouseUp, AddressOf element_MouseButtonHandler
+        RemoveHandler element.MouseDown, AddressOf element_MouseButtonHandler
+        RemoveHandler element.MouseLeftButtonDown, AddressOf element_MouseButtonHandler
+        RemoveHandler element.MouseLeftButtonUp, AddressOf element_MouseButtonHandler
+        RemoveHandler element.MouseRightButtonDown, AddressOf element_MouseButtonHandler
+        RemoveHandler element.MouseRightButtonUp, AddressOf element_MouseButtonHandler
+        RemoveHandler element.MouseEnter, AddressOf element_MouseHandler
+        RemoveHandler element.MouseLeave, AddressOf element_MouseHandler
+        RemoveHandler element.MouseMove, AddressOf element_MouseHandler
         AddHandler element.MouseUp, AddressOf element_MouseButtonHandler
         AddHandler element.MouseDown, AddressOf element_MouseButtonHandler
         ' A single left click raises MouseDown, MouseLeftButtonDown, MouseUp and
@@ -27,7 +36,7 @@ Public Class MouseExtension
     Private Shared Sub element_MouseButtonHandler(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs)
         Dim element = CType(sender, FrameworkElement)
         ' The command is read when the event fires, so a later replacement command is the one that
-        ' runs. If the value is Nothing, Execute throws.
+        ' runs. If the value is Nothing, nothing is executed.
         Dim command = GetMouseExtensionCommand(element)
         ' X and Y are relative to the element's top-left corner, not the window's.
         Dim passthrough = New PassthroughKeyAndMouse With {
@@ -37,7 +46,7 @@ Public Class MouseExtension
             .Y = e.GetPosition(element).Y,
             .LeftButtonPressed = e.LeftButton = System.Windows.Input.MouseButtonState.Pressed,
             .RightButtonPressed = e.RightButton = System.Windows.Input.MouseButtonState.Pressed}
-        command.Execute(passthrough)
+        If command IsNot Nothing Then command.Execute(passthrough)
     End Sub
     ''' <summary>
     ''' Enter, leave and move events carry no changed button, but the left and right states are
@@ -54,7 +63,7 @@ Public Class MouseExtension
             .LeftButtonPressed = e.LeftButton = System.Windows.Input.MouseButtonState.Pressed,
             .RightButtonPressed = e.RightButton = System.Windows.Input.MouseButtonState.Pressed
             }
-        command.Execute(passthrough)
+        If command IsNot Nothing Then command.Execute(passthrough)
     End Sub
     Public Shared Sub SetMouseExtensionCommand(ByVal element As UIElement, ByVal value As System.Windows.Input.ICommand)
         element.SetValue(MouseExtensionCommandProperty, value)
