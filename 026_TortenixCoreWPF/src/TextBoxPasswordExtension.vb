@@ -46,7 +46,7 @@ Public Class TextBoxPasswordExtension
 
     ''' <summary>
     ''' The handler is detached while the box is written, so that write does not loop back through
-    ''' PasswordChanged. The handler is re-attached even when Attach is False.
+    ''' PasswordChanged. The handler is re-attached only when Attach is True.
     ''' </summary>
     Private Shared Sub OnPasswordPropertyChanged(ByVal sender As DependencyObject, ByVal e As DependencyPropertyChangedEventArgs)
         Dim passwordBox = TryCast(sender, PasswordBox)
@@ -55,7 +55,9 @@ Public Class TextBoxPasswordExtension
             passwordBox.Password = CStr(e.NewValue)
         End If
 
-        AddHandler passwordBox.PasswordChanged, AddressOf PasswordChanged
+        If GetAttach(passwordBox) Then
+            AddHandler passwordBox.PasswordChanged, AddressOf PasswordChanged
+        End If
     End Sub
 
     Private Shared Sub Attach(ByVal sender As DependencyObject, ByVal e As DependencyPropertyChangedEventArgs)
@@ -77,7 +79,7 @@ Public Class TextBoxPasswordExtension
 
         ' Clearing the box inside its own PasswordChanged handler raises the event again, this
         ' time with an empty password.
-        If (passwordBox.Password < "0" Or passwordBox.Password > "9") And passwordBox.Password <> "" Then
+        If passwordBox.Password Like "*[!0-9]*" And passwordBox.Password <> "" Then
             passwordBox.Password = ""
             e.Handled = True
         End If
