@@ -88,6 +88,7 @@ Public Class WPFBootstrapper
 		ErrorContext.Message = e.Exception.Message
 		ErrorContext.StackTrace = e.Exception.StackTrace
 		ErrorContext.AdditionalInformation = "Error raised by " & sender.ToString
+		InternalError.Display("Dispatcher Error", ErrorContext)
 		' Marks the exception handled, so the application keeps running.
 		e.Handled = True
 	End Sub
@@ -100,7 +101,7 @@ Public Class WPFBootstrapper
 			ErrorContext.Message = e.ExceptionObject.ToString
 			ErrorContext.StackTrace = ""
 			ErrorContext.AdditionalInformation = "Error raised by " & sender.ToString
-			InternalError.Display("App Domain Error", e.ExceptionObject)
+			InternalError.Display("App Domain Error", ErrorContext)
 		Catch ex As Exception
 		End Try
 	End Sub
