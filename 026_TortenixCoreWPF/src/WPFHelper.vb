@@ -78,6 +78,8 @@ Public Class WPFHelper
 					foundChild = CType(child, T)
 					Exit For
 				End If
+				foundChild = FindChild(Of T)(child, childName)
+				If foundChild IsNot Nothing Then Exit For
 			Else
 				' Return the child.
 				foundChild = CType(child, T)
@@ -107,6 +109,8 @@ Public Class WPFHelper
 					foundChild = CType(child, T)
 					Exit For
 				End If
+				foundChild = FindChildByUID(Of T)(child, UID)
+				If foundChild IsNot Nothing Then Exit For
 			Else
 				' Return the child.
 				foundChild = CType(child, T)
