@@ -215,8 +215,11 @@ Public Class WindowBase
                     IsDragging = False
                 End If
             Catch ex As Exception
-                AdornerLayer.GetAdornerLayer(DragScope).Remove(Adorner)
+                If Adorner IsNot Nothing Then AdornerLayer.GetAdornerLayer(DragScope).Remove(Adorner)
                 Adorner = Nothing
+                RemoveHandler CType(DragScope, UIElement).PreviewDragOver, AddressOf DragScope_DragOver
+                RemoveHandler CType(DragScope, UIElement).DragLeave, AddressOf DragScope_DragLeave
+                RemoveHandler CType(DragScope, UIElement).QueryContinueDrag, AddressOf DragScope_QueryContinueDrag
                 IsDragging = False
             End Try
         ElseIf TypeOf sender Is ListBox Then
@@ -252,8 +255,11 @@ Public Class WindowBase
                     IsDragging = False
                 End If
             Catch ex As Exception
-                AdornerLayer.GetAdornerLayer(DragScope).Remove(Adorner)
+                If Adorner IsNot Nothing Then AdornerLayer.GetAdornerLayer(DragScope).Remove(Adorner)
                 Adorner = Nothing
+                RemoveHandler CType(DragScope, UIElement).PreviewDragOver, AddressOf DragScope_DragOver
+                RemoveHandler CType(DragScope, UIElement).DragLeave, AddressOf DragScope_DragLeave
+                RemoveHandler CType(DragScope, UIElement).QueryContinueDrag, AddressOf DragScope_QueryContinueDrag
                 IsDragging = False
             End Try
         ElseIf TypeOf sender Is ContentControl Then
@@ -289,8 +295,11 @@ Public Class WindowBase
                 IsDragging = False
 
             Catch ex As Exception
-                AdornerLayer.GetAdornerLayer(DragScope).Remove(Adorner)
+                If Adorner IsNot Nothing Then AdornerLayer.GetAdornerLayer(DragScope).Remove(Adorner)
                 Adorner = Nothing
+                RemoveHandler DragScope.PreviewDragOver, AddressOf DragScope_DragOver
+                RemoveHandler DragScope.DragLeave, AddressOf DragScope_DragLeave
+                RemoveHandler DragScope.QueryContinueDrag, AddressOf DragScope_QueryContinueDrag
                 IsDragging = False
             End Try
         End If
