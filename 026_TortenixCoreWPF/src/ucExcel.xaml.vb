@@ -262,9 +262,9 @@ Partial Public Class ucExcel
                     .FilterIndex = 1
                     ' ShowDialog returns a nullable Boolean. Cancel gives False, and no file is
                     ' written.
-                    If .ShowDialog() Then
-                        ' ExcelWorkbook has to be set before "Save" runs. With Nothing this call
-                        ' throws, and by then the user has already picked a path.
+                    If Me.ExcelWorkbook IsNot Nothing AndAlso .ShowDialog() Then
+                        ' ExcelWorkbook has to be set before "Save" runs. Without it no dialog
+                        ' is shown and no file is written.
                         Me.ExcelWorkbook.Save(.FileName)
                     End If
                 End With
