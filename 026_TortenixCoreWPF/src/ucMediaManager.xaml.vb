@@ -284,6 +284,7 @@ Partial Public Class ucMediaManager
     ''' </summary>
     Private Sub MenuBarButtonCommandExecute(Param As Object)
         Dim ButtonKey As String = CType(Param, String)
+        If ImageSource Is Nothing AndAlso (ButtonKey = "ExportMedia" OrElse ButtonKey = "RotateMedia" OrElse ButtonKey = "FlipMedia" OrElse ButtonKey = "ShrinkMedia" OrElse ButtonKey = "CropMedia") Then Return
 
         Select Case ButtonKey
             Case "AddMedia"
@@ -404,6 +405,8 @@ Partial Public Class ucMediaManager
                                                       (Canvas.GetTop(CropRect) * realWidth),
                                                       (CropRect.Width * realWidth),
                                                       (CropRect.Height * realWidth))
+                rect.Width = Math.Min(rect.Width, ImageSource.PixelWidth - rect.X)
+                rect.Height = Math.Min(rect.Height, ImageSource.PixelHeight - rect.Y)
 
                 Dim c As CroppedBitmap = New CroppedBitmap(ImageSource, rect)
                 ' Saving replaces MediaData, which also clears the cached bitmap shown under the
