@@ -14,6 +14,7 @@ Public Class ucMediaPlayer
     Dim TotalTime As New TimeSpan
     Private m_TransformVal As Double, m_MediaSliderPos As Double, m_PlayPause As String, m_MediaPlayerPosition As String, m_Duration As Double
     Private m_ButtonCommand As Object
+    Private m_IsDragging As Boolean
 
     Public Sub New()
 
@@ -37,6 +38,10 @@ Public Class ucMediaPlayer
         timer.Interval = TimeSpan.FromSeconds(1)
         AddHandler timer.Tick, AddressOf timer_Tick
         timer.Start()
+        AddHandler Me.Unloaded, Sub(s, ev) timer.Stop()
+        AddHandler Me.Loaded, Sub(s, ev) timer.Start()
+        Me.AddHandler(Thumb.DragStartedEvent, New DragStartedEventHandler(AddressOf Thumb_DragStarted), True)
+        Me.AddHandler(Thumb.DragCompletedEvent, New DragCompletedEventHandler(AddressOf Thumb_DragCompleted), True)
 
 
     End Sub
@@ -52,10 +57,12 @@ Public Class ucMediaPlayer
                 ' Both times are shown in decimal minutes, not m:ss. For example, 90 s of 150 s
                 ' shows "1.50 / 2.50".
                 MediaPlayerPosition = "Duration: " & Me.TortenixMediaPlayer.Position.TotalMinutes.ToString("N2") + " / " + Me.TotalTime.TotalMinutes.ToString("N2")
-                ' This runs every second whether or not the thumb is being dragged. The binding is
+                ' This is skipped while the thumb is being dragged. The binding is
                 ' TwoWay, so a drag only changes MediaSliderPos, and the seek itself happens in
                 ' Slider_DragCompleted.
-                MediaSliderPos = Me.TortenixMediaPlayer.Position.TotalSeconds
+                If Not m_IsDragging Then
+                    MediaSliderPos = Me.TortenixMediaPlayer.Position.TotalSeconds
+                End If
             Else
                 MediaPlayerPosition = "Duration: "
             End If
@@ -70,6 +77,14 @@ Public Class ucMediaPlayer
         If Me.TotalTime.TotalSeconds > 0 Then
             Me.TortenixMediaPlayer.Position = TimeSpan.FromSeconds(Me.MediaSliderPos)
         End If
+    End Sub
+
+    Private Sub Thumb_DragStarted(ByVal sender As Object, ByVal e As DragStartedEventArgs)
+        m_IsDragging = True
+    End Sub
+
+    Private Sub Thumb_DragCompleted(ByVal sender As Object, ByVal e As DragCompletedEventArgs)
+        m_IsDragging = False
     End Sub
 
     Public Property TransformVal() As Double
