@@ -50,9 +50,9 @@ Public Class ucPivotGrid
 
     Private Sub DataSourceChanged(oldValue As IEnumerable, newValue As IEnumerable)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("DataSource"))
-        ' A FlatDataSource is built only while none exists, so later DataSource values leave the
-        ' grid, selector and chart on the first items source.
-        If FlatDataSource Is Nothing Then
+        ' A FlatDataSource is built whenever none exists or its items source differs from the
+        ' new DataSource value, so the grid, selector and chart follow the current items source.
+        If FlatDataSource Is Nothing OrElse FlatDataSource.ItemsSource IsNot newValue Then
             Dim fds = New FlatDataSource()
             fds.ItemsSource = newValue
             FlatDataSource = fds
