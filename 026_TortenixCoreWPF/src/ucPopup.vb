@@ -10,6 +10,7 @@ Public Class ucPopup
     ''' timer, so it fires once.
     ''' </summary>
     Private Sub ucPopup_Opened(sender As Object, e As EventArgs) Handles MyBase.Opened
+        If DispatcherTimer IsNot Nothing Then DispatcherTimer.Stop()
         DispatcherTimer = New DispatcherTimer()
         DispatcherTimer.Interval = TimeSpan.FromSeconds(1)
         AddHandler DispatcherTimer.Tick, AddressOf DispatcherTimer_Tick
