@@ -144,9 +144,9 @@ Public Class ucTextCopyBox
         Select Case ToolBarItemKey
             Case "Copy"
 
-                ' CopyText must not be Nothing here, because Clipboard.SetText rejects Nothing
-                ' with ArgumentNullException.
-                Clipboard.SetText(Me.CopyText)
+                ' Clipboard.SetText rejects Nothing with ArgumentNullException, so Nothing is
+                ' not copied.
+                If Me.CopyText IsNot Nothing Then Clipboard.SetText(Me.CopyText)
 
             Case "Mail"
 
@@ -167,7 +167,7 @@ Public Class ucTextCopyBox
     Private Sub URLLink_RequestNavigate(sender As Object, e As RequestNavigateEventArgs)
         ' Opens the URI with the shell's default handler. Marking the event handled stops it
         ' routing further.
-        Process.Start(New ProcessStartInfo(e.Uri.AbsoluteUri))
+        Process.Start(New ProcessStartInfo(e.Uri.AbsoluteUri) With {.UseShellExecute = True})
         e.Handled = True
     End Sub
 
