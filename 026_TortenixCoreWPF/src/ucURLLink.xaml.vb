@@ -59,9 +59,9 @@ Partial Public Class ucURLLink
 
 
     Private Sub btnCopyLink_Click(sender As Object, e As RoutedEventArgs)
-        ' Clipboard.SetText throws ArgumentNullException while URLLink is still Nothing, its
-        ' default.
-        System.Windows.Clipboard.SetText(Me.URLLink)
+        ' Clipboard.SetText throws ArgumentNullException for Nothing, the default of URLLink,
+        ' so nothing is copied until a link has been set.
+        If Me.URLLink IsNot Nothing Then System.Windows.Clipboard.SetText(Me.URLLink)
     End Sub
 
     Private Sub URLLink_RequestNavigate(sender As Object, e As RequestNavigateEventArgs)
