@@ -111,7 +111,7 @@ Public Class winShowError
         ' window's modal loop runs, and is closed once that returns.
         Dim win As New winShowErrorDetailed With {.WindowStartupLocation = WindowStartupLocation.Manual, .Left = Me.Left, .Top = Me.Top}
         Hide()
-        win.Display(Title, ErrorContext)
+        win.Display(txtTitle.Text, ErrorContext)
         Close()
 
     End Sub
