@@ -126,7 +126,7 @@ Public Class winShowErrorDetailed
         ' Each inner context opens in a new window at this position, so nesting goes as deep as
         ' the chain. This window stays open beneath.
         Dim win As New winShowErrorDetailed With {.WindowStartupLocation = WindowStartupLocation.Manual, .Left = Me.Left, .Top = Me.Top}
-        win.Display(Title, InnerErrorContext)
+        win.Display(txtTitle.Text, InnerErrorContext)
 
     End Sub
 
