@@ -77,9 +77,14 @@ Public Class winSplash
     End Sub
 
     Public Sub SetLoadingText(Text As String)
-        LoadingText = Text
-        ' A new caption restarts the count from 0.
-        percent = 0
+        ' A new caption restarts the count from 0, on the UI thread like the timer ticks.
+        Me.Dispatcher.Invoke(New Action(
+            Sub()
+                LoadingText = Text
+                If percent > 100 AndAlso timer IsNot Nothing Then timer.Start()
+                percent = 0
+            End Sub
+        ))
     End Sub
 
     Private Sub DisplayVersion()
