@@ -92,6 +92,10 @@ Public Class CarouselCentreItemBehavior
           ByVal e As RoutedEventArgs)
         Dim carousel As XamCarouselListBox = TryCast(sender, XamCarouselListBox)
         If carousel IsNot Nothing Then
+            Dim oldHandler As EventHandler = GetLayoutHandler(carousel)
+            If oldHandler IsNot Nothing Then
+                RemoveHandler carousel.LayoutUpdated, oldHandler
+            End If
             Dim layoutHandler As New EventHandler(Sub(s, args) UpdateCentreItem(carousel))
             SetLayoutHandler(carousel, layoutHandler)
             AddHandler carousel.LayoutUpdated, layoutHandler
