@@ -24,6 +24,7 @@ Public Class CollapsePanelOnOverflowBehavior
 
     Protected Overrides Sub OnDetaching()
         RemoveHandler AssociatedObject.ScrollChanged, AddressOf OnScrollChanged
+        If _debounceTimer IsNot Nothing Then _debounceTimer.Stop()
     End Sub
 
     Private Sub OnScrollChanged(sender As Object, e As ScrollChangedEventArgs)
