@@ -128,6 +128,7 @@ Partial Public Class ConsoleView
                 ' Abort close process, could not close the database manager
                 e.Cancel = True
                 Bootstrapper.LogFileWriter.WriteLine($"{Now.ToString} - Close Request Aborted")
+                isClosingHandled = False
                 Exit Sub
             Else
                 ' Shutdown closes the remaining windows, and this window's OnClosing runs again at
@@ -141,7 +142,11 @@ Partial Public Class ConsoleView
             End If
 
         Catch ex As Exception
-
+            isClosingHandled = False
+            Try
+                Bootstrapper.LogFileWriter.WriteLine($"{Now.ToString} - Close Request Aborted: {ex}")
+            Catch
+            End Try
         End Try
 
     End Sub
@@ -203,7 +208,7 @@ Partial Public Class ConsoleView
                                     ' Get the binding expression for the dependency property
                                     Dim binding As BindingExpression = BindingOperations.GetBindingExpression(clickAreaItem, dpd.DependencyProperty)
                                     If binding IsNot Nothing Then
-                                        bindingDetails &= $"{dpd.DependencyProperty.Name} = <{binding.ParentBinding.Path.Path}>" & vbCrLf
+                                        bindingDetails &= $"{dpd.DependencyProperty.Name} = <{binding.ParentBinding.Path?.Path}>" & vbCrLf
                                     End If
                                 End If
                             Next
