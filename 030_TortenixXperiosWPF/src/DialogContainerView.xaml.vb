@@ -12,7 +12,7 @@ Partial Public Class DialogContainerView
         ' A call from another thread is handed to the dispatcher and returns without setting the
         ' content here.
         If Me.Dispatcher IsNot Nothing AndAlso Not Me.Dispatcher.CheckAccess() Then
-            Me.Dispatcher.Invoke(Sub() Me.SetDataContext(ViewModel))
+            Me.Dispatcher.Invoke(Sub() Me.SetContent(ViewModel))
             Exit Sub
         End If
         Me.DialogContentControl.Content = ViewModel
