@@ -27,9 +27,11 @@ Public Class DropCommandConverter
             args.DroppedFiles = New List(Of String)
             ' FileDrop data is an array of path strings. Each path is added with CStr in the order
             ' the array holds them.
-            For Each item In droppedObjects
-                args.DroppedFiles.Add(CStr(item))
-            Next
+            If droppedObjects IsNot Nothing Then
+                For Each item In droppedObjects
+                    args.DroppedFiles.Add(CStr(item))
+                Next
+            End If
             Return args
         Else
             Return Nothing
