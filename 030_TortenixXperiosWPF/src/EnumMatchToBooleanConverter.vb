@@ -18,7 +18,7 @@ Public Class EnumMatchToBooleanConverter
     Public Function Convert(value As Object, targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IValueConverter.Convert
         ' A null value or parameter gives False, so an unset binding shows as unmatched.
         If value Is Nothing OrElse parameter Is Nothing Then Return False
-        Dim val As String = value
+        Dim val As String = value.ToString()
         Dim param As String = parameter.ToString()
         ' The match ignores case and culture, so "Active" and "ACTIVE" are equal here.
         Return val.Equals(param, StringComparison.InvariantCultureIgnoreCase)
