@@ -66,6 +66,7 @@ Public Class ExcelManager
         Dim lResult As New ServerReplyContext
         Dim Filename As String
         Filename = IO.Path.GetTempFileName
+        IO.File.Delete(Filename)
         ' GetTempFileName creates an empty .tmp file. Only its name is reused, so tmpA1B2.tmp
         ' becomes tmpA1B2.xlsx in the same folder.
         Filename = IO.Path.GetDirectoryName(Filename) & "\" & IO.Path.GetFileNameWithoutExtension(Filename) & ".xlsx"
@@ -141,14 +142,16 @@ Public Class ExcelManager
             Dim lExporter As New DataPresenterExcelExporter
             AddHandler lExporter.ExportEnded, AddressOf DataPresenterExcelExporter_ExportEnded
             AddHandler lExporter.CellExporting, AddressOf DataPresenterExcelExporter_CellExporting
+            AddHandler lExporter.RecordExported, Sub(s, args) DataContext.CurrentExportRecord += 1
             ' Kept in a field because the ExportEnded handler opens this same file.
             Filename = IO.Path.GetTempFileName
+            IO.File.Delete(Filename)
             Filename = IO.Path.GetDirectoryName(Filename) & "\" & IO.Path.GetFileNameWithoutExtension(Filename) & ".xlsx"
             Try
                 ' Excel2007 format matches the .xlsx extension.
                 lExporter.Export(lGrid, Filename, WorkbookFormat.Excel2007)
             Catch ex As Exception
-
+                BaseViewModel.DisplayErrorMessage("Export to Excel", ex, True)
             End Try
 
 
