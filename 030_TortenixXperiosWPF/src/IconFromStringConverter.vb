@@ -57,7 +57,7 @@ Public Class IconFromStringConverter
         ' consumer must scale the result.
         If targetType Is GetType(System.Windows.Media.Geometry) Then
             'If we are going to use this in a web2d image element - then we want a geometry and not the font
-            Return New FormattedText(iconString, CultureInfo.CurrentUICulture, FlowDirection.LeftToRight, New Typeface(MaterialDesignFontFamily.Value, FontStyles.Normal, FontWeights.Light, FontStretches.Normal, ContentFontFamily.Value), 48, Brushes.Black, 1.0).BuildHighlightGeometry(New Point(0, 0))
+            Return New FormattedText(If(iconString, String.Empty), CultureInfo.CurrentUICulture, FlowDirection.LeftToRight, New Typeface(MaterialDesignFontFamily.Value, FontStyles.Normal, FontWeights.Light, FontStretches.Normal, ContentFontFamily.Value), 48, Brushes.Black, 1.0).BuildHighlightGeometry(New Point(0, 0))
         End If
         'Return the string for the ui control to put in its icon property
         Return iconString
