@@ -39,8 +39,8 @@ Public Class InsightWindowLoader : Implements IInsightWindowLoader
 
         Dim ThePrintTicket As PrintTicket = Nothing
 
-        ' Only Report documents build a ticket here, and the paginator size below is read from
-        ' this ticket.
+        ' Only Report documents build a ticket here; otherwise the paginator size below is read
+        ' from the dialog's ticket.
         Select Case IVM.CurrentInsightDocumentViewModel.TortenixDocumentType
             Case ViewModels.IInsightDocumentViewModel.TortenixDocumentTypeEnum.Report
                 Dim RVM As ViewModels.InsightDocumentReportViewModel = IVM.CurrentInsightDocumentViewModel
@@ -56,7 +56,7 @@ Public Class InsightWindowLoader : Implements IInsightWindowLoader
                     O = PageOrientation.Landscape
                     ' Landscape swaps the dimensions, so a 100 x 150 definition becomes 150 wide
                     ' by 100 high.
-                    PMS = New PageMediaSize(PageMediaSizeName.ISOA4Extra, PS.PageHeight, PS.PageWidth)
+                    PMS = New PageMediaSize(PS.PageHeight, PS.PageWidth)
                 End If
 
 
@@ -83,6 +83,10 @@ Public Class InsightWindowLoader : Implements IInsightWindowLoader
             PD.PrintQueue.DefaultPrintTicket = ThePrintTicket
 
             Console.WriteLine("Window Loader - Thread Is " & System.Threading.Thread.CurrentThread.ManagedThreadId)
+
+            If ThePrintTicket Is Nothing Then
+                ThePrintTicket = PD.PrintTicket
+            End If
 
             ' The media size is in device-independent units (1/96 inch), matching the layout size
             ' used in GetPage.
