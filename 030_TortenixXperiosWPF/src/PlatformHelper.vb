@@ -40,7 +40,7 @@ Public Class PlatformHelper
         ' Idle time is TickCount minus the tick of the last input, both in milliseconds since
         ' boot. For example, TickCount 500000 and dwTime 440000 give 60000 ms, so the result is
         ' one minute before now.
-        Return Date.Now.AddMilliseconds(-(Environment.TickCount - LastInput.dwTime))
+        Return Date.Now.AddMilliseconds(-((Environment.TickCount - LastInput.dwTime) And UInteger.MaxValue))
     End Function
 
     ReadOnly Property TortenixConfigViewModel As TortenixConfigViewModel Implements IPlatformHelper.TortenixConfigViewModel
@@ -97,7 +97,7 @@ Public Class PlatformHelper
 
                     If ConfigViewModel.ProxyHost <> "" OrElse ConfigViewModel.ProxyPort <> 0 Then
                         'Validate
-                        If ConfigViewModel.ProxyHost.StartsWith("Http://") OrElse ConfigViewModel.ProxyHost.StartsWith("Https://") OrElse (ConfigViewModel.ProxyPort = 0 And ConfigViewModel.ProxyHost <> "bypass") Then
+                        If ConfigViewModel.ProxyHost.StartsWith("Http://", System.StringComparison.OrdinalIgnoreCase) OrElse ConfigViewModel.ProxyHost.StartsWith("Https://", System.StringComparison.OrdinalIgnoreCase) OrElse (ConfigViewModel.ProxyPort = 0 And ConfigViewModel.ProxyHost <> "bypass") Then
                             MessageBox.Show("Invalid Proxy details Specified - " & ConfigViewModel.ProxyHost, "Tortenix Xperios - Get Proxy Details")
                             ' Only host and port are reset here. Username and password stay as
                             ' loaded.
@@ -454,7 +454,7 @@ Public Class PlatformHelper
             Dim win As New winShowInformation
             ' An owner is assigned only after the main window has loaded, because WPF rejects an
             ' owner window that has never been shown.
-            If System.Windows.Application.Current.MainWindow.IsLoaded Then
+            If System.Windows.Application.Current.MainWindow IsNot Nothing AndAlso System.Windows.Application.Current.MainWindow.IsLoaded Then
                 win.Owner = ActiveWindow()
             End If
             win.Display(Title, Message)
