@@ -118,7 +118,9 @@ Public Class SpreadsheetViewModel
         Set(value As String)
             If Me.ChangePropertyValue(Of String)(m_Heading, value) Then
                 Me.RaisePropertyChanged("Heading")
-                Me.ucExcel.Heading = value
+                If Me.ucExcel IsNot Nothing Then
+                    Me.ucExcel.Heading = value
+                End If
             End If
         End Set
     End Property
