@@ -23,7 +23,7 @@ Public Class TortenixImpressionsView
         If Me.DataContext.GetType = GetType(TortenixImpressionsViewModel) AndAlso SelectClickedItem Then
             Dim vo As TortenixImpressionsViewModel = CType(Me.DataContext, TortenixImpressionsViewModel)
             ' Clicking any element without an IElementViewModel context clears the selection.
-            If GetType(IElementViewModel).IsAssignableFrom(e.OriginalSource.dataContext.GetType) Then
+            If e.OriginalSource.dataContext IsNot Nothing AndAlso GetType(IElementViewModel).IsAssignableFrom(e.OriginalSource.dataContext.GetType) Then
                 vo.ImpressionViewModel.ItemSelected(e.OriginalSource.dataContext)
             Else
                 vo.ImpressionViewModel.ItemCleared()
