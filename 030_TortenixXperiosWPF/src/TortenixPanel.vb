@@ -154,10 +154,9 @@ Public Class TortenixPanel
     ''' <param name="item">The TortenixPanelItem to update.</param>
     Friend Sub UpdateTortenixPanelItemContent(ByVal item As TortenixPanelItem)
         If rootStackPanel IsNot Nothing Then
-            ' This adds the item's content rather than the item itself, and only when the item is
-            ' not already a child.
+            ' This adds the item itself, and only when the item is not already a child.
             If Not rootStackPanel.Children.Contains(item) Then
-                rootStackPanel.Children.Add(TryCast(item.Content, UIElement))
+                rootStackPanel.Children.Add(item)
             End If
         End If
     End Sub
