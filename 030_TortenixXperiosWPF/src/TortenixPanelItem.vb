@@ -29,9 +29,11 @@ Public Class TortenixPanelItem
         ctl.OnEnabledChanged(CType(e.OldValue, Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum), DirectCast(ctl.Enabled, Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum))
     End Sub
     Protected Sub OnEnabledChanged(OldValue As Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum, NewValue As Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum)
-        ' SetParent must have run first. Each change adds one one-shot subscription, so two
+        ' No layout update is requested before SetParent has run. Each change adds one one-shot subscription, so two
         ' changes before a layout pass cause two layout updates.
-        AddHandler Me.parentPanel.LayoutUpdated, AddressOf OnLayoutChanged
+        If Me.parentPanel IsNot Nothing Then
+            AddHandler Me.parentPanel.LayoutUpdated, AddressOf OnLayoutChanged
+        End If
         ' EnabledOnStartup items start collapsed. Any other value shows the item, even one the
         ' panel had collapsed.
         If NewValue = Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum.EnabledOnStartup Then
