@@ -344,9 +344,9 @@ Public Class ViewLoader
             For Each o In Application.Current.Windows
 
                 If CType(o, Window).DataContext IsNot Nothing Then
-                    Dim BaseViewModel = CType(CType(o, Window).DataContext, IBaseViewModel)
+                    Dim BaseViewModel = TryCast(CType(o, Window).DataContext, IBaseViewModel)
 
-                    If GetType(IContainerViewModel).IsAssignableFrom(BaseViewModel.GetType) AndAlso CType(BaseViewModel, IContainerViewModel).ChildViewModel.ViewModelID = ViewModelID Then
+                    If BaseViewModel IsNot Nothing AndAlso GetType(IContainerViewModel).IsAssignableFrom(BaseViewModel.GetType) AndAlso CType(BaseViewModel, IContainerViewModel).ChildViewModel IsNot Nothing AndAlso CType(BaseViewModel, IContainerViewModel).ChildViewModel.ViewModelID = ViewModelID Then
                         ' A minimized window is first restored to normal so it can be seen when
                         ' activated. Every matching window is activated, and the last one ends up
                         ' in front.
@@ -478,6 +478,7 @@ Public Class ViewLoader
         If Filter = "X" Then
             Dim dialog As New Microsoft.Win32.OpenFileDialog With {
             .Filter = "Txt files (*.txt)|*.txt",
+            .InitialDirectory = StartDirectory,
             .FilterIndex = 1
             }
 
@@ -496,6 +497,7 @@ Public Class ViewLoader
         Else
             Dim dialog As New Microsoft.Win32.OpenFileDialog With {
                .Filter = If(Filter = "", "all files (*.*)|*.*", Filter),
+               .InitialDirectory = StartDirectory,
                .FilterIndex = 1
                }
             dialog.Multiselect = True
