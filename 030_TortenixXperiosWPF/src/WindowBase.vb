@@ -66,8 +66,8 @@ Public Class WindowBase
                 ' Each missing translation is written as a resx data entry, with & written as
                 ' &amp; in the value.
                 For Each item As KeyValuePair(Of String, String) In TortenixLanguage.MissingResources
-                    ResText.AppendLine(String.Format("  <data name=""{0}"" xml:space=""preserve"">", item.Key))
-                    ResText.AppendLine(String.Format("     <value>{0}</value>", item.Value.Replace("&", "&amp;")))
+                    ResText.AppendLine(String.Format("  <data name=""{0}"" xml:space=""preserve"">", System.Security.SecurityElement.Escape(item.Key)))
+                    ResText.AppendLine(String.Format("     <value>{0}</value>", System.Security.SecurityElement.Escape(item.Value)))
                     ResText.AppendLine("  </data>")
                 Next
                 Clipboard.SetText(ResText.ToString)
@@ -128,7 +128,7 @@ Public Class WindowBase
                     ' run time against whatever view model the grid uses. With check boxes
                     ' shown, the count is the ticked rows, and zero rows means no drag starts.
                     If ViewModel.GetType.GetInterface("IListBaseViewCollection") IsNot Nothing AndAlso ViewModel.ShowSelectCheckBox Then
-                        NoOfItems = ViewModel.VmFilteredList.Count(Function(item) item.IsSelected)
+                        NoOfItems = System.Linq.Enumerable.Count(System.Linq.Enumerable.Cast(Of Object)(CType(ViewModel.VmFilteredList, System.Collections.IEnumerable)), Function(item As Object) CBool(item.IsSelected))
                     End If
                     If NoOfItems > 0 Then StartDragInProcAdorner(sender, e, NoOfItems)
                 ElseIf TypeOf sender Is ListBox Then
@@ -232,6 +232,11 @@ Public Class WindowBase
                 RemoveHandler DragScope.QueryContinueDrag, AddressOf DragScope_QueryContinueDrag
                 IsDragging = False
             Catch ex As Exception
+                If DragScope IsNot Nothing Then
+                    RemoveHandler DragScope.PreviewDragOver, AddressOf DragScope_DragOver
+                    RemoveHandler DragScope.DragLeave, AddressOf DragScope_DragLeave
+                    RemoveHandler DragScope.QueryContinueDrag, AddressOf DragScope_QueryContinueDrag
+                End If
                 If Adorner IsNot Nothing Then
                     AdornerLayer.GetAdornerLayer(DragScope).Remove(Adorner)
                 End If
@@ -267,6 +272,11 @@ Public Class WindowBase
                 RemoveHandler DragScope.QueryContinueDrag, AddressOf DragScope_QueryContinueDrag
                 IsDragging = False
             Catch ex As Exception
+                If DragScope IsNot Nothing Then
+                    RemoveHandler DragScope.PreviewDragOver, AddressOf DragScope_DragOver
+                    RemoveHandler DragScope.DragLeave, AddressOf DragScope_DragLeave
+                    RemoveHandler DragScope.QueryContinueDrag, AddressOf DragScope_QueryContinueDrag
+                End If
                 If Adorner IsNot Nothing Then
                     AdornerLayer.GetAdornerLayer(DragScope).Remove(Adorner)
                 End If
@@ -303,6 +313,11 @@ Public Class WindowBase
                 RemoveHandler DragScope.QueryContinueDrag, AddressOf DragScope_QueryContinueDrag
                 IsDragging = False
             Catch ex As Exception
+                If DragScope IsNot Nothing Then
+                    RemoveHandler DragScope.PreviewDragOver, AddressOf DragScope_DragOver
+                    RemoveHandler DragScope.DragLeave, AddressOf DragScope_DragLeave
+                    RemoveHandler DragScope.QueryContinueDrag, AddressOf DragScope_QueryContinueDrag
+                End If
                 If Adorner IsNot Nothing Then
                     AdornerLayer.GetAdornerLayer(DragScope).Remove(Adorner)
                 End If
@@ -353,9 +368,9 @@ Public Class WindowBase
     End Sub
     Public Sub ProcessDrop(sender As Object, e As DragEventArgs)
 
-        ' A drop that did not begin with a drag from this window has no start control and is
+        ' A drop that did not begin with a drag in progress from this window is
         ' ignored.
-        If DragStartControl Is Nothing Then Exit Sub
+        If DragStartControl Is Nothing OrElse Not IsDragging Then Exit Sub
 
         'Now we having the starting point and the final drop item
         Dim StartElement As DependencyObject = TryCast(e.OriginalSource, DependencyObject)
