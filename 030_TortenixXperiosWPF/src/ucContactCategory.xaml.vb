@@ -39,7 +39,9 @@ Partial Public Class ucContactCategory
         CType(d, ucContactCategory).OnEditModeChanged()
     End Sub
     Private Sub OnEditModeChanged()
-        RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ContactCategoryList"))
+        m_ContactCategoryAvailableList = Nothing
+        RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ContactCategoryAvailableList"))
+        RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ContactCategorySelectedList"))
     End Sub
 
 
