@@ -398,9 +398,14 @@ Partial Public Class ucMediaManager
 
                 Dim DialogOK As Boolean? = SaveFileDialog.ShowDialog()
                 If DialogOK Then
-                    ' Only png, bmp, jpeg and jpg are written. Any other MediaType closes the
-                    ' dialog without creating a file.
-                    Select Case Me.MediaType
+                    ' The format follows the chosen extension, or MediaType when the extension is
+                    ' not one of these. Only png, bmp, jpeg and jpg are written. Any other type
+                    ' closes the dialog without creating a file.
+                    Dim ExportType As String = "image/" & System.IO.Path.GetExtension(SaveFileDialog.FileName).TrimStart("."c).ToLowerInvariant()
+                    If ExportType <> "image/png" AndAlso ExportType <> "image/bmp" AndAlso ExportType <> "image/jpeg" AndAlso ExportType <> "image/jpg" Then
+                        ExportType = Me.MediaType
+                    End If
+                    Select Case ExportType
                         Case "image/png"
                             Dim BitmapEncoder As New PngBitmapEncoder()
                             BitmapEncoder.Frames.Add(BitmapFrame.Create(Me.ImageSource))
@@ -476,11 +481,15 @@ Partial Public Class ucMediaManager
                 Dim ScaleRatio As Double = (Me.ImageSource.Width / Me.MediaImage.ActualWidth * Me.ImageSource.PixelWidth / Me.ImageSource.Width)
                 ' With that ratio, a rectangle at 10,10 sized 200x200 becomes pixels 40,40 sized
                 ' 800x800. Each Double is narrowed to Integer by VB conversion, which rounds to
-                ' the nearest value.
-                Dim sourceBounds As New Int32Rect(Canvas.GetLeft(Me.CropRect) * ScaleRatio,
-                                                  Canvas.GetTop(Me.CropRect) * ScaleRatio,
-                                                  Me.CropRect.Width * ScaleRatio,
-                                                  Me.CropRect.Height * ScaleRatio)
+                ' the nearest value. The bounds are clipped to the bitmap's pixel size.
+                Dim CropLeft As Integer = Math.Min(Math.Max(CInt(Canvas.GetLeft(Me.CropRect) * ScaleRatio), 0), Me.ImageSource.PixelWidth - 1)
+                Dim CropTop As Integer = Math.Min(Math.Max(CInt(Canvas.GetTop(Me.CropRect) * ScaleRatio), 0), Me.ImageSource.PixelHeight - 1)
+                Dim CropRight As Integer = Math.Min(CInt((Canvas.GetLeft(Me.CropRect) + Me.CropRect.Width) * ScaleRatio), Me.ImageSource.PixelWidth)
+                Dim CropBottom As Integer = Math.Min(CInt((Canvas.GetTop(Me.CropRect) + Me.CropRect.Height) * ScaleRatio), Me.ImageSource.PixelHeight)
+                Dim sourceBounds As New Int32Rect(CropLeft,
+                                                  CropTop,
+                                                  Math.Max(CropRight - CropLeft, 1),
+                                                  Math.Max(CropBottom - CropTop, 1))
 
                 Dim CroppedBitmap As New CroppedBitmap(Me.ImageSource, sourceBounds)
                 SaveBitmap(CroppedBitmap)
@@ -494,6 +503,7 @@ Partial Public Class ucMediaManager
             Case "ClearMedia"
                 ' Setting MediaData to Nothing already clears the cache through
                 ' OnMediaDataChanged. MediaType keeps its old value.
+                Me.ShowCropRect = Visibility.Hidden
                 Me.MediaData = Nothing
                 m_ImageSource = Nothing
         End Select
