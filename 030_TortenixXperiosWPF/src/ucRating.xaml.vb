@@ -359,6 +359,8 @@ Partial Public Class ucRating
         TempUserRating = Rating
         SubmittedRating = False
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("WhichStarList"))
+        RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("WhichMargin"))
+        RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("SubmitVisible"))
     End Sub
 
     ''' <summary>
