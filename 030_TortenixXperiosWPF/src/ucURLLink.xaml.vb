@@ -50,7 +50,9 @@ Public Class ucURLLink
     End Sub
 
     Private Sub btnCopyLink_Click(sender As Object, e As RoutedEventArgs)
-        Clipboard.SetText(URLLink)
+        If URLLink IsNot Nothing Then
+            Clipboard.SetText(URLLink)
+        End If
     End Sub
 
     ''' <summary>
