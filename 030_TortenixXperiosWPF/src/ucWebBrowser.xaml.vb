@@ -67,6 +67,7 @@ Public Class ucWebBrowser
 
     End Property
     Private WebView2Initialised As Boolean = False
+    Private LastTempFile As String = Nothing
     Private Shared Sub HTMLPropertyChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
         Dim uc As ucWebBrowser = CType(d, ucWebBrowser)
         uc.OnHTMLPropertyChangedAsync(e)
@@ -81,6 +82,13 @@ Public Class ucWebBrowser
             End If
             ' Reset so the load of this content is not treated as a followed link.
             InitialNavigationCompleted = False
+            If LastTempFile IsNot Nothing Then
+                Try
+                    File.Delete(LastTempFile)
+                Catch ex As Exception
+                End Try
+                LastTempFile = Nothing
+            End If
             If String.IsNullOrEmpty(e.NewValue) Then
                 ' Optionally, show a blank page or a message
                 Dim blankHtml = "<!DOCTYPE html><html><body></body></html>"
@@ -93,6 +101,7 @@ Public Class ucWebBrowser
                     ' Content over 1,000,000 characters goes to a uniquely named temp file rather
                     ' than a string; the count is characters, so the UTF-8 file can be larger.
                     File.WriteAllText(tempFile, e.NewValue, System.Text.Encoding.UTF8)
+                    LastTempFile = tempFile
                     WB2.Source = New Uri(tempFile)
                 Else
                     ' Use NavigateToString for smaller content
