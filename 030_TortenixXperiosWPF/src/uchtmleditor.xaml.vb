@@ -344,6 +344,8 @@ Partial Public Class ucHTMLEditor
 
         Catch ex As Exception
             _isInitialised = False
+            IsBusy = False
+            MessageBox.Show(ex.Message, "HTML Editor", MessageBoxButton.OK, MessageBoxImage.Error)
 
         End Try
 
