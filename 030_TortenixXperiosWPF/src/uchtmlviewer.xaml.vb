@@ -130,8 +130,9 @@ Partial Public Class ucHTMLViewer
             AddHandler ViewerWebView.CoreWebView2.WebMessageReceived, AddressOf WebMessageReceived
             ViewerWebView.NavigateToString(ViewerHtml)
 
-        Catch
+        Catch ex As Exception
             _isInitialised = False
+            System.Diagnostics.Trace.TraceError("HTML viewer initialisation failed: " & ex.ToString())
         End Try
 
     End Sub
