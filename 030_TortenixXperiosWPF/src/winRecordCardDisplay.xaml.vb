@@ -20,9 +20,9 @@ Public Class winRecordCardDisplay
                 Return
             End If
             CType(DataContext, IContainerViewModel).Closing()
+            ' Sessions are ended only when the close goes ahead.
+            CType(DataContext, IContainerViewModel).DisplayPanelCollectionViewModel.EndAllSessions()
         End If
-        ' Sessions are ended only when the close goes ahead.
-        CType(DataContext, IContainerViewModel).DisplayPanelCollectionViewModel.EndAllSessions()
     End Sub
 #End Region
 
