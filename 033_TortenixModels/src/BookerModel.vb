@@ -10,7 +10,7 @@ Public Class BookerModel : Inherits ContactBaseModel
 #Region "Overrides"
     Public Overrides ReadOnly Property RecordTypeDsc As String
         Get
-            Return Archive.ToString
+            Return "Booker"
         End Get
     End Property
     Public Overrides ReadOnly Property RecordTypeTable As String
