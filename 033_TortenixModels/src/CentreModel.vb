@@ -40,8 +40,8 @@ Public Class CentreModel
 
     Public Overrides ReadOnly Property RecordTypeDsc As String
         Get
-            ' With no Area set, Nullable ToString returns an empty string rather than throwing.
-            Return Area.ToString
+            ' Describes the record type, independent of whether an Area is set.
+            Return "Centre"
         End Get
     End Property
 
