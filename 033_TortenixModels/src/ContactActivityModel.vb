@@ -80,6 +80,7 @@ Partial Public Class ContactActivityModel
                 .BCCopy = 0
             }
             Post.ContactActivityItemModels.Add(ToInfo)
+        Next
             If BccEmailList IsNot Nothing Then
                 For Each Bcc As CommunicationInfo In BccEmailList
                     Dim BCCInfo As New ContactActivityItemModel With {
@@ -110,7 +111,6 @@ Partial Public Class ContactActivityModel
                     Post.ContactActivityItemModels.Add(CCInfo)
                 Next
             End If
-        Next
         ' The caller's attachment objects are changed in place: each has its ContactActivity
         ' overwritten and is added by reference, not copied.
         If Attachments IsNot Nothing Then
