@@ -15,9 +15,8 @@ Public Class ReportCommentModel
     <DataMember()> Public Property Position() As Integer
     Public Overrides ReadOnly Property RecordTypeDsc As String
         Get
-            ' The description is the parent category's GUID as text, not CommentText. All
-            ' comments in one category give the same value.
-            Return ReportCommentCategory.ToString
+            ' The description is the comment's own text.
+            Return CommentText
         End Get
     End Property
     Public Overrides ReadOnly Property RecordTypeTable As String
