@@ -14,9 +14,8 @@ Public Class ReportTechniqueModel
     <DataMember()> Public Property TechniqueDsc() As String
     Public Overrides ReadOnly Property RecordTypeDsc As String
         Get
-            ' The description is the category's GUID as text, not TechniqueDsc. Techniques in
-            ' one category share it.
-            Return ReportTechniqueCategory.ToString
+            ' The description is the technique's own TechniqueDsc.
+            Return TechniqueDsc
         End Get
     End Property
     Public Overrides ReadOnly Property RecordTypeTable As String
