@@ -35,12 +35,12 @@ Public Class TeacherContractYearAllowanceModel
 #Region "Constructor"
 
     Public Sub New()
-        Allowance = Guid.NewGuid
+        Allowance = Guid.Empty
         MinutesPerYear = 0
         MinimumMinutes = 0
-        ' Only Allowance gets a fresh key; both link keys stay Guid.Empty until set, so a new
+        ' Only TeacherContractYearAllowance gets a fresh key; both link keys stay Guid.Empty until set, so a new
         ' entry is tied to no contract year.
-        TeacherContractYearAllowance = Guid.Empty
+        TeacherContractYearAllowance = Guid.NewGuid
         TeacherContractYear = Guid.Empty
     End Sub
 #End Region
