@@ -45,7 +45,7 @@ Public Class UserModel
 
     Public Overrides ReadOnly Property RecordTypeDsc As String
         Get
-            Return Theme
+            Return UsersName
         End Get
     End Property
 
