@@ -68,10 +68,10 @@ Public Class TortenixSupportTicket
     End Function
 
     Public Function GetSupportTickets(ByVal CustomerNo As Integer, ByVal IncludeClosed As Boolean, ByVal IncludeWithSupport As Boolean, ByVal IncludeWithUser As Boolean, ByVal IncludeWithDeveloper As Boolean, ByVal UpdatedSince As Date, ByVal FromDate As Date) As List(Of dtoSupportTicket)
-        Return New List(Of dtoSupportTicket)(Me.Client.GetSupportTickets(CustomerNo, True, True, True, False, UpdatedSince, FromDate))
+        Return New List(Of dtoSupportTicket)(Me.Client.GetSupportTickets(CustomerNo, IncludeClosed, IncludeWithSupport, IncludeWithUser, IncludeWithDeveloper, UpdatedSince, FromDate))
     End Function
     Public Function GetSupportTicketsExtended(ByVal CustomerNo As Integer, ByVal IncludeClosed As Boolean, ByVal IncludeWithSupport As Boolean, ByVal IncludeWithUser As Boolean, ByVal IncludeWithDeveloper As Boolean, ByVal UpdatedSince As Date, ByVal FromDate As Date) As List(Of dtoSupportTicketExtended)
-        Return New List(Of dtoSupportTicketExtended)(Me.Client.GetSupportTicketsExtended(CustomerNo, True, True, True, False, UpdatedSince, FromDate))
+        Return New List(Of dtoSupportTicketExtended)(Me.Client.GetSupportTicketsExtended(CustomerNo, IncludeClosed, IncludeWithSupport, IncludeWithUser, IncludeWithDeveloper, UpdatedSince, FromDate))
     End Function
     ''' <summary>
     ''' Attachments are fetched by event id, not by ticket id.
