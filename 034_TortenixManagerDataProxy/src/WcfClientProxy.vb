@@ -72,7 +72,7 @@ Public Class WcfClientProxy(Of T As Class)
                         ' once and never retried. It derives from CommunicationException, so
                         ' this test must stay ahead of the CommunicationException branch.
                         If TypeOf targetInvocationException.InnerException Is FaultException Then
-                            Throw
+                            Throw targetInvocationException.InnerException
                         ElseIf TypeOf targetInvocationException.InnerException Is ChannelTerminatedException Then
                             lastEx = targetInvocationException.InnerException
                             Threading.Thread.Sleep(_retryInterval)
@@ -120,6 +120,8 @@ Public Class WcfClientProxy(Of T As Class)
 
                 End Try
 
+            Catch ex As FaultException
+                Throw
             Catch ex As EndpointNotFoundException
                 lastEx = ex
                 _channelFactory.Abort()
@@ -136,6 +138,19 @@ Public Class WcfClientProxy(Of T As Class)
                 lastEx = ex
                 _channelFactory.Abort()
                 Threading.Thread.Sleep(_retryInterval)
+            Finally
+                Dim commChan = TryCast(baseChan, ICommunicationObject)
+                If commChan IsNot Nothing Then
+                    If hit AndAlso commChan.State <> CommunicationState.Faulted Then
+                        Try
+                            commChan.Close()
+                        Catch
+                            commChan.Abort()
+                        End Try
+                    Else
+                        commChan.Abort()
+                    End If
+                End If
             End Try
 
 
