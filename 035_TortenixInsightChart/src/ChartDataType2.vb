@@ -75,7 +75,9 @@ Public Class ChartDataType2
             Initialised = False
             BuildSeriesColumnList()
             Initialised = True
-            BuildExampleData()
+            If cbxSeries.Value IsNot Nothing Then
+                BuildExampleData()
+            End If
         End If
 
     End Sub
@@ -92,8 +94,8 @@ Public Class ChartDataType2
         Dim ArList As New ArrayList
 
         For Each dc As DataColumn In m_DataView.Table.Columns
-            ' The label column is left out so one column is not used as both label and series. At
-            ' least one other numeric column must exist for ArList(0).
+            ' The label column is left out so one column is not used as both label and series. When
+            ' no other numeric column exists the series is left empty.
             If dc.ColumnName <> cbxLabel.Value Then
                 Select Case dc.DataType.ToString.ToLower
                     Case "system.guid"
@@ -107,7 +109,11 @@ Public Class ChartDataType2
         Next
 
         cbxSeries.DataSource = ArList
-        cbxSeries.Value = ArList(0)
+        If ArList.Count > 0 Then
+            cbxSeries.Value = ArList(0)
+        Else
+            cbxSeries.Value = Nothing
+        End If
 
         'Set the width of the columns in the drop downs.
         cbxSeries.DisplayLayout.Bands(0).Columns(0).Width = cbxSeries.Width
