@@ -540,7 +540,7 @@ Public Class ChartManager
 
         SupportedCharts.Add("SplineArea", New ChartDefinition("SplineArea",
                                    "2DArea",
-                                   "Stacked Area Chart",
+                                   "Spline Area Chart",
                                    ChartType.SplineAreaChart,
                                    "<p>A Spline Chart is a form of area chart. It has all the features " & _
                                    "and characteristics of an area chart, with the added feature of " & _
