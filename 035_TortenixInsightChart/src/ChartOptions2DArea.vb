@@ -29,7 +29,9 @@ Public Class ChartOptions2DArea
             ' The resource name is built from this type's namespace, so moving the class or the
             ' xml file changes the lookup. A missing resource returns Nothing.
             oStream = oAsm.GetManifestResourceStream(Me.GetType().Namespace & ".Default2DArea.xml")
-            m_ChartExample.LoadPreset(oStream, True)
+            Using oStream
+                m_ChartExample.LoadPreset(oStream, True)
+            End Using
             ' Visibility is forced on after the preset loads, whatever the preset says. Extents
             ' are kept from the preset.
             m_ChartExample.Axis.Y.Labels.Visible = True
