@@ -28,8 +28,9 @@ Public Class ChartOptions2DBar
         If SetToDefault Then
             ' The resource name is built from this type's namespace, so the embedded file must be
             ' named "Tortenix.Insight.Chart.Default2DBar.xml".
-            Dim PresetStream As IO.Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".Default2DBar.xml")
-            m_ChartExample.LoadPreset(PresetStream, True)
+            Using PresetStream As IO.Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".Default2DBar.xml")
+                m_ChartExample.LoadPreset(PresetStream, True)
+            End Using
             ' Label, legend and series-label visibility are forced on here, whatever the preset
             ' holds; only the extents come from the preset.
             m_ChartExample.Axis.Y.Labels.Visible = True
