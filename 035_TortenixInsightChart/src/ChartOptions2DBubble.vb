@@ -19,18 +19,20 @@ Public Class ChartOptions2DBubble
         If SetToDefault Then
             ' The resource name is built from this type's namespace, so the XML has to be embedded
             ' under that same namespace.
-            Dim ChartStream As IO.Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".Default2DBubble.xml")
+            Using ChartStream As IO.Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".Default2DBubble.xml")
 
-            m_ChartExample.LoadPreset(ChartStream, True)
+                m_ChartExample.LoadPreset(ChartStream, True)
+            End Using
         End If
 
         ' Both trackbars accept only 0 to 255, so an extent outside that range throws here.
-        Me.trackYExtent.Value = AnalysisChart.ChartControl.Axis.Y.Extent
-        Me.trackXExtent.Value = AnalysisChart.ChartControl.Axis.X.Extent
-        chkShowYLabels.Checked = AnalysisChart.ChartControl.Axis.Y.Labels.Visible
-        chkShowXLabels.Checked = AnalysisChart.ChartControl.Axis.X.Labels.Visible
-        chkShowYSeriesLabels.Checked = AnalysisChart.ChartControl.Axis.Y.Labels.SeriesLabels.Visible
-        chkShowLegend.Checked = AnalysisChart.ChartControl.Legend.Visible
+        Dim source As Infragistics.Win.UltraWinChart.UltraChart = If(SetToDefault, m_ChartExample, AnalysisChart.ChartControl)
+        Me.trackYExtent.Value = source.Axis.Y.Extent
+        Me.trackXExtent.Value = source.Axis.X.Extent
+        chkShowYLabels.Checked = source.Axis.Y.Labels.Visible
+        chkShowXLabels.Checked = source.Axis.X.Labels.Visible
+        chkShowYSeriesLabels.Checked = source.Axis.Y.Labels.SeriesLabels.Visible
+        chkShowLegend.Checked = source.Legend.Visible
 
         Me.Dock = DockStyle.Fill
     End Sub
@@ -43,6 +45,7 @@ Public Class ChartOptions2DBubble
         chkShowYLabels.Checked = m_ChartExample.Axis.Y.Labels.Visible
         chkShowXLabels.Checked = m_ChartExample.Axis.X.Labels.Visible
         Me.chkShowYSeriesLabels.Checked = m_ChartExample.Axis.Y.Labels.SeriesLabels.Visible
+        chkShowLegend.Checked = m_ChartExample.Legend.Visible
     End Sub
 
     Private Sub trackYExtent_ValueChanged(sender As Object, e As EventArgs) Handles trackYExtent.ValueChanged
