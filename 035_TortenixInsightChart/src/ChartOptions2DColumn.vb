@@ -22,8 +22,9 @@ Public Class ChartOptions2DColumn
 
         If SetToDefault Then
             'Load specific preset settings
-            Dim sr As System.IO.Stream = Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".Default2DColumn.xml")
-            m_ChartExample.LoadPreset(sr, True)
+            Using sr As System.IO.Stream = Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".Default2DColumn.xml")
+                m_ChartExample.LoadPreset(sr, True)
+            End Using
 
             'Want to show y-axis and NOT show x-axis. Get's changed from not being set in the preset
             m_ChartExample.Axis.Y.Labels.Visible = True
