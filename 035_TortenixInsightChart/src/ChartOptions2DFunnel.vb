@@ -14,9 +14,10 @@ Public Class ChartOptions2DFunnel
         If SetToDefault Then
             ' The resource name is built from this type's namespace, so the namespace and the
             ' embedded file name must match. An unmatched name gives a Nothing stream.
-            Dim str As System.IO.Stream = _
+            Using str As System.IO.Stream = _
                 Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".Default2DFunnel.xml")
-            m_ChartExample.LoadPreset(str, True)
+                m_ChartExample.LoadPreset(str, True)
+            End Using
             m_ChartExample.Legend.Visible = True
         Else
             m_ChartExample.Legend.Visible = AnalysisChart.ChartControl.Legend.Visible
