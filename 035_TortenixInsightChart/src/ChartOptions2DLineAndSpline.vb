@@ -14,9 +14,10 @@ Public Class ChartOptions2DLineAndSpline
         m_AnalysisChart = AnalysisChart
 
         If SetToDefault Then
-            Dim str As System.IO.Stream = _
+            Using str As System.IO.Stream = _
                 Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".Default2DLineAndSpline.xml")
-            m_ChartExample.LoadPreset(str, True)
+                m_ChartExample.LoadPreset(str, True)
+            End Using
             ' These run after LoadPreset, so they override whatever the preset holds.
             m_ChartExample.Axis.Y.Labels.Visible = True
             m_ChartExample.Axis.X.Labels.Visible = True
