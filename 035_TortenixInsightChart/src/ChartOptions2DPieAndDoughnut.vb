@@ -25,8 +25,9 @@ Public Class ChartOptions2DPieAndDoughnut
         If SetToDefault Then
             ' The resource name follows the runtime type's namespace, so moving the class or
             ' renaming the embedded XML makes the stream Nothing.
-            Dim Stream As System.IO.Stream = Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace + ".Default2DPieAndDoughnut.xml")
-            m_ChartExample.LoadPreset(Stream, True)
+            Using Stream As System.IO.Stream = Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace + ".Default2DPieAndDoughnut.xml")
+                m_ChartExample.LoadPreset(Stream, True)
+            End Using
             ' Set after the preset so a fresh default always shows the legend, whatever the preset
             ' holds.
             m_ChartExample.Legend.Visible = True
