@@ -20,8 +20,9 @@ Public Class ChartOptions2DPyramid
         If SetToDefault Then
             ' The resource name follows the runtime type's namespace; if the class moves or the
             ' XML is not embedded under this name, the stream is Nothing.
-            Dim Stream As System.IO.Stream = Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace + ".Default2DPyramid.xml")
-            m_ChartExample.LoadPreset(Stream, True)
+            Using Stream As System.IO.Stream = Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace + ".Default2DPyramid.xml")
+                m_ChartExample.LoadPreset(Stream, True)
+            End Using
             m_ChartExample.Legend.Visible = True
         Else
             ' Copies the live chart's legend state so the preview matches it.
