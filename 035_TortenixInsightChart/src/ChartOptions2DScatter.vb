@@ -19,20 +19,22 @@ Public Class ChartOptions2DScatter
         If SetToDefault Then
             ' The resource name comes from this class's namespace, so the preset must be embedded
             ' under it or the stream is Nothing.
-            Dim stream As System.IO.Stream = System.Reflection.[Assembly].GetExecutingAssembly().GetManifestResourceStream(Me.[GetType]().Namespace + ".Default3DScatter.xml")
-            m_ChartExample.LoadPreset(stream, True)
+            Using stream As System.IO.Stream = System.Reflection.[Assembly].GetExecutingAssembly().GetManifestResourceStream(Me.[GetType]().Namespace + ".Default3DScatter.xml")
+                m_ChartExample.LoadPreset(stream, True)
+            End Using
         End If
 
-        ' Values come from the analysis chart, and the change handlers copy them into the sample
-        ' chart. An extent outside the track bar's 0–255 range makes setting Value throw.
-        Me.trackYExtent.Value = AnalysisChart.ChartControl.Axis.Y.Extent
-        Me.trackXExtent.Value = AnalysisChart.ChartControl.Axis.X.Extent
+        ' Values come from the analysis chart, or from the preset when defaults were loaded, and
+        ' the change handlers copy them into the sample chart. An extent outside the track bar's 0–255 range makes setting Value throw.
+        Dim source As Infragistics.Win.UltraWinChart.UltraChart = If(SetToDefault, m_ChartExample, AnalysisChart.ChartControl)
+        Me.trackYExtent.Value = source.Axis.Y.Extent
+        Me.trackXExtent.Value = source.Axis.X.Extent
 
-        Me.chkShowYLabels.Checked = AnalysisChart.ChartControl.Axis.Y.Labels.Visible
-        Me.chkShowXLabels.Checked = AnalysisChart.ChartControl.Axis.X.Labels.Visible
-        Me.chkShowYSeriesLabels.Checked = AnalysisChart.ChartControl.Axis.Y.Labels.SeriesLabels.Visible
+        Me.chkShowYLabels.Checked = source.Axis.Y.Labels.Visible
+        Me.chkShowXLabels.Checked = source.Axis.X.Labels.Visible
+        Me.chkShowYSeriesLabels.Checked = source.Axis.Y.Labels.SeriesLabels.Visible
 
-        Me.chkShowLegend.Checked = AnalysisChart.ChartControl.Legend.Visible
+        Me.chkShowLegend.Checked = source.Legend.Visible
 
         Me.Dock = DockStyle.Fill
     End Sub
@@ -48,6 +50,8 @@ Public Class ChartOptions2DScatter
         Me.chkShowYLabels.Checked = Me.m_ChartExample.Axis.Y.Labels.Visible
         Me.chkShowXLabels.Checked = Me.m_ChartExample.Axis.X.Labels.Visible
         Me.chkShowYSeriesLabels.Checked = Me.m_ChartExample.Axis.Y.Labels.SeriesLabels.Visible
+
+        Me.chkShowLegend.Checked = Me.m_ChartExample.Legend.Visible
     End Sub
 
     ''' <summary>
