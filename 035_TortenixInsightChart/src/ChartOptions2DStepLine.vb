@@ -23,19 +23,21 @@ Public Class ChartOptions2DStepLine
         If SetToDefault = True Then
             ' The resource name is built from this type's namespace, so the embedded preset file
             ' must sit under that same namespace.
-            Dim stream As Stream = Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".Default2DStep.xml") 'Load the xml file that contains the preset
-            m_ChartExample.LoadPreset(stream, True)
+            Using stream As Stream = Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".Default2DStep.xml") 'Load the xml file that contains the preset
+                m_ChartExample.LoadPreset(stream, True)
+            End Using
         End If
 
-        ' Load the controls with values from the chart
-        trackYExtent.Value = AnalysisChart.ChartControl.Axis.Y.Extent
+        ' Load the controls with values from the chart, or from the preset when defaults were loaded
+        Dim source As UltraChart = If(SetToDefault, m_ChartExample, AnalysisChart.ChartControl)
+        trackYExtent.Value = source.Axis.Y.Extent
         ' Both sliders run from 0 to 255, so an axis extent outside that range makes the Value
         ' assignment throw.
-        trackXExtent.Value = AnalysisChart.ChartControl.Axis.X.Extent
-        chkShowYLabels.Checked = AnalysisChart.ChartControl.Axis.Y.Labels.Visible
-        chkShowXLabels.Checked = AnalysisChart.ChartControl.Axis.X.Labels.Visible
-        chkShowYSeriesLabels.Checked = AnalysisChart.ChartControl.Axis.Y.Labels.SeriesLabels.Visible
-        chkShowLegend.Checked = AnalysisChart.ChartControl.Legend.Visible
+        trackXExtent.Value = source.Axis.X.Extent
+        chkShowYLabels.Checked = source.Axis.Y.Labels.Visible
+        chkShowXLabels.Checked = source.Axis.X.Labels.Visible
+        chkShowYSeriesLabels.Checked = source.Axis.Y.Labels.SeriesLabels.Visible
+        chkShowLegend.Checked = source.Legend.Visible
         Me.Dock = DockStyle.Fill
     End Sub
 
@@ -49,6 +51,7 @@ Public Class ChartOptions2DStepLine
         chkShowYLabels.Checked = m_ChartExample.Axis.Y.Labels.Visible
         chkShowXLabels.Checked = m_ChartExample.Axis.X.Labels.Visible
         chkShowYSeriesLabels.Checked = m_ChartExample.Axis.Y.Labels.SeriesLabels.Visible
+        chkShowLegend.Checked = m_ChartExample.Legend.Visible
     End Sub
 
     Private Sub trackYExtent_ValueChanged(sender As Object, e As EventArgs) Handles trackYExtent.ValueChanged
