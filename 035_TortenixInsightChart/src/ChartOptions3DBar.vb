@@ -31,10 +31,11 @@ Public Class ChartOptions3DBar
 
 
             'Then set the options to the default options for bar charts
-            Dim meStream As IO.Stream = Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".Default3DBar.xml")
-            ' The resource name is built from the class namespace, so moving the class changes the
-            ' lookup key.
-            m_ChartExample.LoadPreset(meStream, True)
+            Using meStream As IO.Stream = Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".Default3DBar.xml")
+                ' The resource name is built from the class namespace, so moving the class changes the
+                ' lookup key.
+                m_ChartExample.LoadPreset(meStream, True)
+            End Using
             ' Set after the preset loads so these flags override whatever the preset holds.
             CType(m_ChartExample.Axis.Y.Labels, AxisLabelAppearanceBase).Visible = True
             CType(m_ChartExample.Axis.X.Labels, AxisLabelAppearanceBase).Visible = True
