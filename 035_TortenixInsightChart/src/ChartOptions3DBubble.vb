@@ -23,18 +23,20 @@ Public Class ChartOptions3DBubble
         If SetToDefault Then
             ' The resource name is built from this type's namespace, so renaming the namespace
             ' changes the name looked up.
-            Dim XML As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".Default3DBubble.xml")
-            Me.m_ChartExample.LoadPreset(XML, True)
+            Using XML As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".Default3DBubble.xml")
+                Me.m_ChartExample.LoadPreset(XML, True)
+            End Using
         End If
         ' Each TrackBar spans 0 to 255, so an extent outside that range throws. A value equal to
         ' the current position raises no ValueChanged, so the example chart keeps its own or
         ' preset value.
-        Me.trackYExtent.Value = AnalysisChart.ChartControl.Axis.Y.Extent
-        Me.trackXExtent.Value = AnalysisChart.ChartControl.Axis.X.Extent
-        Me.chkShowYLabels.Checked = AnalysisChart.ChartControl.Axis.Y.Labels.Visible
-        Me.chkShowXLabels.Checked = AnalysisChart.ChartControl.Axis.X.Labels.Visible
-        Me.chkShowYSeriesLabels.Checked = AnalysisChart.ChartControl.Axis.Y.Labels.SeriesLabels.Visible
-        Me.chkShowLegend.Checked = AnalysisChart.ChartControl.Legend.Visible
+        Dim source As UltraChart = If(SetToDefault, m_ChartExample, AnalysisChart.ChartControl)
+        Me.trackYExtent.Value = source.Axis.Y.Extent
+        Me.trackXExtent.Value = source.Axis.X.Extent
+        Me.chkShowYLabels.Checked = source.Axis.Y.Labels.Visible
+        Me.chkShowXLabels.Checked = source.Axis.X.Labels.Visible
+        Me.chkShowYSeriesLabels.Checked = source.Axis.Y.Labels.SeriesLabels.Visible
+        Me.chkShowLegend.Checked = source.Legend.Visible
 
         Me.Dock = DockStyle.Fill
     End Sub
@@ -45,6 +47,7 @@ Public Class ChartOptions3DBubble
         Me.chkShowYLabels.Checked = Me.m_ChartExample.Axis.Y.Labels.Visible
         Me.chkShowXLabels.Checked = Me.m_ChartExample.Axis.X.Labels.Visible
         Me.chkShowYSeriesLabels.Checked = Me.m_ChartExample.Axis.Y.Labels.SeriesLabels.Visible
+        Me.chkShowLegend.Checked = Me.m_ChartExample.Legend.Visible
     End Sub
 
     Private Sub trackYExtent_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles trackYExtent.ValueChanged
