@@ -23,8 +23,9 @@ Public Class ChartOptions3DColumn
             ' The resource name is built from this type's namespace, e.g.
             ' "Tortenix.Insight.Chart.Default3DColumn.xml", so the namespace and the embedded file
             ' name must stay in step.
-            Dim defaultXML As Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace & ".Default3DColumn.xml")
-            m_ChartExample.LoadPreset(defaultXML, True)
+            Using defaultXML As Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace & ".Default3DColumn.xml")
+                m_ChartExample.LoadPreset(defaultXML, True)
+            End Using
             ' Set after LoadPreset so these flags override the preset; the 3D scale comes from the
             ' preset.
             m_ChartExample.Axis.Y.Labels.Visible = True
