@@ -19,8 +19,9 @@ Public Class ChartOptions3DCone
         ' Only legend visibility is carried over from the live chart; the other settings keep the
         ' preview chart's state.
         If (SetToDefault) Then
-            Dim defaultXML As Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace & ".Default3DCone.xml")
-            m_ChartExample.LoadPreset(defaultXML, True)
+            Using defaultXML As Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace & ".Default3DCone.xml")
+                m_ChartExample.LoadPreset(defaultXML, True)
+            End Using
             m_ChartExample.Legend.Visible = True
         Else
             m_ChartExample.Legend.Visible = AnalysisChart.ChartControl.Legend.Visible
