@@ -16,8 +16,9 @@ Public Class ChartOptions3DFunnel
 
             ' The resource name is this type's namespace plus the file name, so moving the class
             ' or renaming the embedded file breaks the lookup.
-            Dim s As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType.Namespace & ".Default3DFunnel.xml")
-            m_ChartExample.LoadPreset(s, True)
+            Using s As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType.Namespace & ".Default3DFunnel.xml")
+                m_ChartExample.LoadPreset(s, True)
+            End Using
 
             m_ChartExample.Legend.Visible = True
 
