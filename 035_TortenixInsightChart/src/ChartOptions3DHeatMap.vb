@@ -17,10 +17,13 @@ Public Class ChartOptions3DHeatMap
 
         If SetToDefault Then
 
-            Dim s As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType.Namespace & ".Default3DHeatMap.xml")
-            m_ChartExample.LoadPreset(s, True)
+            Using s As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType.Namespace & ".Default3DHeatMap.xml")
+                m_ChartExample.LoadPreset(s, True)
+            End Using
 
-        End If
+            ResetOptions()
+
+        Else
 
         ' The track bars run from 0 to 255 and reject any extent outside that range. A control
         ' raises its change event, and so updates the preview, only when the new value differs
@@ -35,11 +38,13 @@ Public Class ChartOptions3DHeatMap
 
         chkShowLegend.Checked = AnalysisChart.ChartControl.Legend.Visible
 
+        End If
+
         Me.Dock = DockStyle.Fill
     End Sub
 
     ''' <summary>
-    ''' Reads the preview back into the controls; the legend check box is left as it is.
+    ''' Reads the preview back into the controls.
     ''' </summary>
     Public Sub ResetOptions() Implements IChartOption.ResetOptions
 
@@ -50,6 +55,8 @@ Public Class ChartOptions3DHeatMap
         chkShowXLabels.Checked = m_ChartExample.Axis.X.Labels.Visible
 
         chkShowYSeriesLabels.Checked = m_ChartExample.Axis.Y.Labels.SeriesLabels.Visible
+
+        chkShowLegend.Checked = m_ChartExample.Legend.Visible
 
     End Sub
 
