@@ -31,8 +31,9 @@ Public Class ChartOptions3DLineAndSpline
         If SetToDefault Then
             ' The resource name is built from this class's namespace, so moving the class to
             ' another namespace changes the name looked up.
-            Dim strm As Stream = Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace + ".Default3DLineAndSpline.xml")
-            m_ChartExample.LoadPreset(strm, True)
+            Using strm As Stream = Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace + ".Default3DLineAndSpline.xml")
+                m_ChartExample.LoadPreset(strm, True)
+            End Using
 
             m_ChartExample.Axis.Y.Labels.Visible = True
             m_ChartExample.Axis.X.Labels.Visible = True
