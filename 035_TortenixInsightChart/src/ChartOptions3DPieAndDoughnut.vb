@@ -27,8 +27,9 @@ Public Class ChartOptions3DPieAndDoughnut
 
 
         If SetToDefault Then
-            Dim strm As Stream = Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace + ".Default3DPieAndDoughnut.xml")
-            m_ChartExample.LoadPreset(strm, True)
+            Using strm As Stream = Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace + ".Default3DPieAndDoughnut.xml")
+                m_ChartExample.LoadPreset(strm, True)
+            End Using
             m_ChartExample.Legend.Visible = True
         Else
             m_ChartExample.Legend.Visible = AnalysisChart.ChartControl.Legend.Visible
@@ -42,6 +43,7 @@ Public Class ChartOptions3DPieAndDoughnut
     End Sub
 
     Public Sub ResetOptions() Implements IChartOption.ResetOptions
+        chkShowLegend.Checked = m_ChartExample.Legend.Visible
         'set up correct row and column info - hide row labels
         m_ChartExample.Data.RowLabelsColumn = 0
         m_ChartExample.Data.UseRowLabelsColumn = True
@@ -59,7 +61,7 @@ Public Class ChartOptions3DPieAndDoughnut
         If (m_ChartTypeKey = "3DConcentricDoughnut") Then
             m_ChartExample.DoughnutChart.Concentric = True
         Else
-            m_ChartExample.DoughnutChart.Concentric = True
+            m_ChartExample.DoughnutChart.Concentric = False
         End If
 
     End Sub
