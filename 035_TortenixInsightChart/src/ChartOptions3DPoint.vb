@@ -13,28 +13,29 @@ Public Class ChartOptions3DPoint
         m_ChartExample = ChartExample
         m_AnalysisChart = AnalysisChart
 
-        ' The preset goes into the preview chart only; the controls below are still filled from
-        ' the analysis chart.
+        ' The controls below are filled from the preset when defaults were loaded, else from the
+        ' analysis chart.
         If SetToDefault Then
-            Dim defaultStream As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace & ".Default3DPoint.xml")
-            m_ChartExample.LoadPreset(defaultStream, True)
+            Using defaultStream As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace & ".Default3DPoint.xml")
+                m_ChartExample.LoadPreset(defaultStream, True)
+            End Using
         End If
 
         ' An extent outside the bars' 0 to 255 range makes this assignment throw. A changed Value
         ' raises ValueChanged, which copies the extent into the preview chart.
-        trackYExtent.Value = AnalysisChart.ChartControl.Axis.Y.Extent
-        trackXExtent.Value = AnalysisChart.ChartControl.Axis.X.Extent
+        Dim source As Infragistics.Win.UltraWinChart.UltraChart = If(SetToDefault, m_ChartExample, AnalysisChart.ChartControl)
+        trackYExtent.Value = source.Axis.Y.Extent
+        trackXExtent.Value = source.Axis.X.Extent
 
-        chkShowYLabels.Checked = AnalysisChart.ChartControl.Axis.Y.Labels.Visible
-        chkShowXLabels.Checked = AnalysisChart.ChartControl.Axis.X.Labels.Visible
-        chkShowYSeriesLabels.Checked = AnalysisChart.ChartControl.Axis.Y.Labels.SeriesLabels.Visible
-        chkShowLegend.Checked = AnalysisChart.ChartControl.Legend.Visible
+        chkShowYLabels.Checked = source.Axis.Y.Labels.Visible
+        chkShowXLabels.Checked = source.Axis.X.Labels.Visible
+        chkShowYSeriesLabels.Checked = source.Axis.Y.Labels.SeriesLabels.Visible
+        chkShowLegend.Checked = source.Legend.Visible
         Me.Dock = DockStyle.Fill
     End Sub
 
     ''' <summary>
-    ''' Re-reads the current preview-chart settings into the controls; the legend check box is left
-    ''' as it is.
+    ''' Re-reads the current preview-chart settings into the controls.
     ''' </summary>
     Public Sub ResetOptions() Implements IChartOption.ResetOptions
         trackYExtent.Value = m_ChartExample.Axis.Y.Extent
@@ -43,6 +44,7 @@ Public Class ChartOptions3DPoint
         chkShowYLabels.Checked = m_ChartExample.Axis.Y.Labels.Visible
         chkShowXLabels.Checked = m_ChartExample.Axis.X.Labels.Visible
         chkShowYSeriesLabels.Checked = m_ChartExample.Axis.Y.Labels.SeriesLabels.Visible
+        chkShowLegend.Checked = m_ChartExample.Legend.Visible
     End Sub
 
     Private Sub trackYExtent_ValueChanged(sender As Object, e As EventArgs) Handles trackYExtent.ValueChanged
