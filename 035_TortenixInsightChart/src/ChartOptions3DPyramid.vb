@@ -8,8 +8,9 @@ Public Class ChartOptions3DPyramid
         m_AnalysisChart = AnalysisChart
 
         If SetToDefault Then
-            Dim defaultStream As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace & ".Default3DPyramid.xml")
-            m_ChartExample.LoadPreset(defaultStream, True)
+            Using defaultStream As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace & ".Default3DPyramid.xml")
+                m_ChartExample.LoadPreset(defaultStream, True)
+            End Using
             ' The default preset always starts with the legend shown.
             m_ChartExample.Legend.Visible = True
         Else
