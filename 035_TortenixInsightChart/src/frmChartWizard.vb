@@ -29,6 +29,9 @@ Public Class frmChartWizard
             ChartExample.ChartType = value
             ' The options panel is rebuilt on every assignment, so only the option control for the
             ' current type stays in the panel. Types with no Case below add no control.
+            For i As Integer = pnlChartOptions.Controls.Count - 1 To 0 Step -1
+                pnlChartOptions.Controls(i).Dispose()
+            Next
             pnlChartOptions.Controls.Clear()
             Select Case m_ChartType
                 Case Infragistics.UltraChart.Shared.Styles.ChartType.ColumnChart, _
@@ -173,6 +176,9 @@ Public Class frmChartWizard
                 pnlChartDataType.Controls.Add(CType(ChartData, Control))
                 ChartData.Initialize(ChartExample, dgExampleData, m_DataView)
             ElseIf Not pnlChartDataType.Controls(0).GetType Is ChartData.GetType Then
+                For i As Integer = pnlChartDataType.Controls.Count - 1 To 0 Step -1
+                    pnlChartDataType.Controls(i).Dispose()
+                Next
                 pnlChartDataType.Controls.Clear()
                 pnlChartDataType.Controls.Add(CType(ChartData, Control))
                 ChartData.Initialize(ChartExample, dgExampleData, m_DataView)
@@ -249,7 +255,7 @@ Public Class frmChartWizard
             Case "SaveLayoutAsPreset"
                 Dim sfdSaveFile As New SaveFileDialog
                 sfdSaveFile.Filter = "Preset Files|*.xml"
-                sfdSaveFile.InitialDirectory = Application.StartupPath & "\Analysis\Presets\"
+                sfdSaveFile.InitialDirectory = UserPresetLocation
                 Dim DirInfo As New IO.DirectoryInfo(sfdSaveFile.InitialDirectory)
                 If Not DirInfo.Exists Then
                     DirInfo.Create()
@@ -278,6 +284,7 @@ Public Class frmChartWizard
         m_AnalysisChart.ChartControl.ChartType = ChartType
         Dim stream As New System.IO.MemoryStream
         ChartExample.SavePreset(stream, "ExampleChart", "ExampleChart", Infragistics.Win.UltraWinChart.WinChartHelper.PresetType.AllParameters)
+        stream.Position = 0
         m_AnalysisChart.ChartControl.LoadPreset(stream, True)
         ' This relies on the data control being the only child of pnlChartDataType.
         CType(pnlChartDataType.Controls(0), IChartData).BindChartData(m_AnalysisChart)
@@ -309,9 +316,10 @@ Public Class frmChartWizard
                 Case 1
                     ' The embedded resource name is this form's namespace, then the combo item,
                     ' then ".xml". A preset list name with no matching resource fails here.
-                    Dim resStream As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType.Namespace & "." & cbxPreset.SelectedItem.ToString & ".xml")
+                    Using resStream As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType.Namespace & "." & cbxPreset.SelectedItem.ToString & ".xml")
 
-                    ChartExample.LoadPreset(resStream, True)
+                        ChartExample.LoadPreset(resStream, True)
+                    End Using
                 Case 2
                     ' Combo items hold file names with their extension, so the folder and the name
                     ' alone give the full path.
@@ -320,7 +328,7 @@ Public Class frmChartWizard
             ' Runs after every load so the option controls show the example chart's new settings.
             m_ChartOption.ResetOptions()
         Catch ex As Exception
-
+            If m_ChartOption IsNot Nothing Then MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Sub
 
