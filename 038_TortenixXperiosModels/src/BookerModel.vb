@@ -6,7 +6,7 @@ Public Class BookerModel
 
     Public Overrides ReadOnly Property RecordTypeDsc As String
         Get
-            Return Archive.ToString
+            Return "Booker"
         End Get
     End Property
 
