@@ -260,10 +260,10 @@ Public Class CalculationInfoModel
         End If
 
         If Not Me.OfferInstallments Then
-            ' This uses TotalFee, so delivery is included. Credit (a negative OutstandingDebt)
+            ' This uses the fee plus the first-payment extras, so delivery is included. Credit (a negative OutstandingDebt)
             ' lowers the amount, which never goes below zero. For example, fee 100, deposit 20 and
             ' debt -150 give -30, so 0 is paid.
-            Dim PayNowValue As Decimal = (TotalFee + Me.DepositAmt)
+            Dim PayNowValue As Decimal = (InstallmentFee + AddToFirstPayment + Me.DepositAmt)
             If Me.OutstandingDebt < 0 Then
                 PayNowValue += Me.OutstandingDebt
             End If
@@ -335,6 +335,7 @@ Public Class CalculationInfoModel
                 End If
 
                 Dim AllocatedAmount As Decimal = 0
+                Dim LineShare As Decimal = Math.Round(InstallmentFee / (Me.MonthlyInstallments.Count - MonthlyInstallmentStartPoint + 1), 2)
                 ' The loop counter is 1-based and lists are 0-based, hence i - 1.
                 For i As Integer = MonthlyInstallmentStartPoint To Me.MonthlyInstallments.Count
                     If i = MonthlyInstallmentStartPoint Then 'Add all arrears to First installment
@@ -356,17 +357,17 @@ Public Class CalculationInfoModel
                                 End If
                             End If
                         Else
-                            Me.MonthlyInstallments(i - 1).ScheduleAmount += Math.Round(InstallmentFee / NumberMonthlyInstallments, 2)
+                            Me.MonthlyInstallments(i - 1).ScheduleAmount += LineShare
                         End If
                         'Add any additional amount on the first payment e.g. shop items
-                        Me.MonthlyInstallments(i - 1).ScheduleAmount += AddToFirstPayment + DepositAmt + Me.DeliveryAmt + Me.DeliveryVATValue
+                        Me.MonthlyInstallments(i - 1).ScheduleAmount += AddToFirstPayment + DepositAmt
                         ' AllocatedAmount counts only fee shares, without the extras, so the last
                         ' line receives just the remaining fee. For example, 100 over 3 lines
                         ' gives 33.33, 33.33 and 33.34.
-                        AllocatedAmount += Math.Round(InstallmentFee / NumberMonthlyInstallments, 2)
+                        AllocatedAmount += LineShare
                     ElseIf i < NumberMonthlyInstallments Then
-                        Me.MonthlyInstallments(i - 1).ScheduleAmount += Math.Round(InstallmentFee / NumberMonthlyInstallments, 2)
-                        AllocatedAmount += Math.Round(InstallmentFee / NumberMonthlyInstallments, 2)
+                        Me.MonthlyInstallments(i - 1).ScheduleAmount += LineShare
+                        AllocatedAmount += LineShare
                     Else
                         'Solves the rounding issues - add the difference to the last invoice
                         Me.MonthlyInstallments(i - 1).ScheduleAmount += InstallmentFee - AllocatedAmount
@@ -436,7 +437,7 @@ Public Class CalculationInfoModel
                                 CalculatedFeeAmount += Me.OutstandingDebt
                                 If CalculatedFeeAmount < 0 Then CalculatedFeeAmount = 0
 
-                                InstallmentArrears = Math.Round((InstallmentFee - CalculatedFeeAmount) / (NumberMonthlyInstallments - 1), 2)
+                                InstallmentArrears = Math.Round((InstallmentFee + AddToFirstPayment + DepositAmt - CalculatedFeeAmount) / (NumberMonthlyInstallments - 1), 2)
                             End If
                         End If
                         ' This starts from the first amount including extras, so the last line
@@ -571,6 +572,7 @@ Public Class CalculationInfoModel
                 End If
 
                 Dim AllocatedAmount As Decimal = 0
+                Dim LineShare As Decimal = Math.Round(InstallmentFee / (Me.TermlyInstallments.Count - TermlyInstallmentStartPoint + 1), 2)
                 For i As Integer = TermlyInstallmentStartPoint To Me.TermlyInstallments.Count
                     If i = TermlyInstallmentStartPoint Then
                         'calculate first installment
@@ -578,21 +580,26 @@ Public Class CalculationInfoModel
                             Me.TermlyInstallments(i - 1).ScheduleAmount = Math.Round(InstallmentFee / NumberTermlyInstallments, 2)
                             If Me.OutstandingDebt < 0 Then
                                 ' Credit is divided by the count less one, taking one share off
-                                ' the first line, which is floored at zero.
-                                Me.TermlyInstallments(i - 1).ScheduleAmount += Math.Round(Me.OutstandingDebt / (NumberTermlyInstallments - 1), 2)
+                                ' the first line (or the whole credit when it is the only line),
+                                ' which is floored at zero.
+                                If NumberTermlyInstallments > 1 Then
+                                    Me.TermlyInstallments(i - 1).ScheduleAmount += Math.Round(Me.OutstandingDebt / (NumberTermlyInstallments - 1), 2)
+                                Else
+                                    Me.TermlyInstallments(i - 1).ScheduleAmount += Me.OutstandingDebt
+                                End If
                                 If Me.TermlyInstallments(i - 1).ScheduleAmount < 0 Then
                                     Me.TermlyInstallments(i - 1).ScheduleAmount = 0
                                 End If
                             End If
                         Else
-                            Me.TermlyInstallments(i - 1).ScheduleAmount += Math.Round(InstallmentFee / NumberTermlyInstallments, 2)
+                            Me.TermlyInstallments(i - 1).ScheduleAmount += LineShare
                         End If
                         'Add any additional amount on the first payment e.g. bursary 1
-                        Me.TermlyInstallments(i - 1).ScheduleAmount += AddToFirstPayment + DepositAmt + Me.DeliveryAmt + Me.DeliveryVATValue
-                        AllocatedAmount += Math.Round(InstallmentFee / NumberTermlyInstallments, 2)
+                        Me.TermlyInstallments(i - 1).ScheduleAmount += AddToFirstPayment + DepositAmt
+                        AllocatedAmount += LineShare
                     ElseIf i < NumberTermlyInstallments Then
-                        Me.TermlyInstallments(i - 1).ScheduleAmount += Math.Round(InstallmentFee / NumberTermlyInstallments, 2)
-                        AllocatedAmount += Math.Round(InstallmentFee / NumberTermlyInstallments, 2)
+                        Me.TermlyInstallments(i - 1).ScheduleAmount += LineShare
+                        AllocatedAmount += LineShare
                     Else
                         'Solves the rounding issues - add the difference to the last invoice
                         Me.TermlyInstallments(i - 1).ScheduleAmount += InstallmentFee - AllocatedAmount
@@ -634,7 +641,7 @@ Public Class CalculationInfoModel
                     If ActualInvoiceDate < DateTime.Now.AddDays(7) Then ActualInvoiceDate = DateTime.Now.AddDays(7)
                     If i = FirstInstallmentNo Then
                         'Add any additional amount on the first payment e.g. shop items
-                        Dim FirstInstallmentAmount As Decimal = InstallmentArrears + AddToFirstPayment + DepositAmt + Me.DeliveryAmt + Me.DeliveryVATValue
+                        Dim FirstInstallmentAmount As Decimal = InstallmentArrears + AddToFirstPayment + DepositAmt
                         ' Credit adjusts the first termly payment only when there is more than one
                         ' term to move the balance onto.
                         If ReturnPayNowValue AndAlso Me.OutstandingDebt < 0 AndAlso NumberTermlyInstallments > 1 Then
@@ -642,7 +649,7 @@ Public Class CalculationInfoModel
                             FirstInstallmentAmount += Me.OutstandingDebt
                             If FirstInstallmentAmount < 0 Then FirstInstallmentAmount = 0
 
-                            InstallmentArrears = Math.Round((InstallmentFee - FirstInstallmentAmount) / (NumberTermlyInstallments - 1), 2)
+                            InstallmentArrears = Math.Round((InstallmentFee + AddToFirstPayment + DepositAmt - FirstInstallmentAmount) / (NumberTermlyInstallments - 1), 2)
                         End If
 
                         Allocatedamount = FirstInstallmentAmount
@@ -652,7 +659,7 @@ Public Class CalculationInfoModel
                         Me.TermlyInstallments.Add(New Installment(ActualInvoiceDate, InstallmentArrears))
                     Else
                         'Solves the rounding issues - add the difference to the last invoice
-                        Me.TermlyInstallments.Add(New Installment(ActualInvoiceDate, InstallmentFee - Allocatedamount))
+                        Me.TermlyInstallments.Add(New Installment(ActualInvoiceDate, InstallmentFee + AddToFirstPayment + DepositAmt - Allocatedamount))
                     End If
                 Next
             End If
