@@ -447,7 +447,7 @@ Public Class ContactModel
     ParentGuardian = 256
     <Description("Teacher")>
     Teacher = 32
-    <Description("XperiosTeacher")>
+    <Description("XperiosCustomer")>
     XperiosCustomer = 32768
     <Description("Crediror")>
     Creditor = 4
