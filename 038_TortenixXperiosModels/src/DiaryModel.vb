@@ -297,7 +297,7 @@ Public Class DiaryModel
         Get
             ' SpecifyKind only relabels the stored value as UTC and does not shift its clock time.
             If StartDateTime.HasValue = True Then Return DateTime.SpecifyKind(StartDateTime.Value, DateTimeKind.Utc)
-            Return Now()
+            Return DateTime.UtcNow
         End Get
     End Property
 
