@@ -511,7 +511,7 @@ Public Shared Function GetCreateSQLite(UseMasterDatabase As Boolean) As List(Of 
     stmt.AppendLine("		left join tblEthnicGroup on tblEthnicGroup.EthnicGroup=tblPupil.EthnicGroup")
     ' Joins only the pupil's tblPupilSchool row with the latest StartDate, so each pupil gets
     ' at most one school row.
-    stmt.AppendLine("		left join tblPupilSchool on PupilSchool=(Select top 1 PupilSchool from tblPupilSchool I where I.PupilID=tblPupil.PupilID order by StartDate desc)")
+    stmt.AppendLine("		left join tblPupilSchool on PupilSchool=(Select PupilSchool from tblPupilSchool I where I.PupilID=tblPupil.PupilID order by StartDate desc limit 1)")
     stmt.AppendLine("		left join tblContact CS on CS.ContactID=tblPupilSchool.SchoolID,")
     ' The comma join repeats each pupil once per tblConfiguration row. The view relies on that
     ' table holding a single row.
