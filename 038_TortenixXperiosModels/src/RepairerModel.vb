@@ -19,7 +19,7 @@ Public Class RepairerModel
   ''' </summary>
   Public Overrides ReadOnly Property RecordTypeDsc As String
     Get
-      Return Archive.ToString
+      Return "Repairer"
     End Get
   End Property
 
