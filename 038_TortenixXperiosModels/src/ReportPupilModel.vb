@@ -111,7 +111,7 @@ Public Class ReportPupilModel
     Me.ReportManagerAnnotation = ""
     Me.ReportManagerComment = ""
     Me.ReportAuthorisedBy = Nothing
-    Me.ReportStatus = ReportStatusEnum.Authorised
+    Me.ReportStatus = ReportStatusEnum.WithTeacher
     Me.ReportTeacherID = Guid.Empty
     Me.NotificationSent = Nothing
     Me.TuitionApplicant = Nothing
