@@ -94,7 +94,12 @@ Public Class AcademicYearProxy
         ' pending local changes.
         Dim sqlList As List(Of String) = AcademicYearModel.GetCreateSQLite(UseMasterDatabase)
         For Each sql As String In sqlList
-          LocalDatabase.ExecuteLocalSQL(sql, dbConnection.Connection)
+          Dim CreateResponse As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, dbConnection.Connection)
+          If Not CreateResponse.Success Then
+            src.Success = CreateResponse.Success
+            src.ErrorContext = CreateResponse.ErrorContext
+            Return src
+          End If
         Next
         ' False tells the caller the table was just created and is empty, so a full sync is
         ' needed; True means the existing table was kept.
@@ -272,7 +277,7 @@ Public Class AcademicYearProxy
                 DBReply.Success = False
                 DBReply.ErrorContext = ProxyHelper.GetErrorContext(e, System.Reflection.MethodBase.GetCurrentMethod.ToString())
                 DBReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlInsertCmd)
-                Exit For
+                Return DBReply
               End Try
 
             End If
@@ -284,7 +289,7 @@ Public Class AcademicYearProxy
           DBReply.ErrorContext.AdditionalInformation = "Connection String : " & dbConnection.Connection.ConnectionString
         End Try
 
-        ' If an update fails, the method returns before this line, so disposing the uncommitted
+        ' If an update or insert fails, the method returns before this line, so disposing the uncommitted
         ' transaction rolls back every row written earlier in this call.
         DBTrans.Commit()
 
