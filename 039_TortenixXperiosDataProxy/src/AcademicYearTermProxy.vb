@@ -67,14 +67,19 @@ Public Class AcademicYearTermProxy
                     If Not rcDelete.Success Then
                         result.Success = False
                         result.ErrorContext = rcDelete.ErrorContext
-                        Return rcDelete
+                        Return result
                     End If
                 End If
 
                 Dim CREATE_TABLE_SQL As List(Of String) = AcademicYearTermModel.GetCreateSQLite(UseMasterDatabase)
 
                 For Each sql In CREATE_TABLE_SQL
-                    LocalDatabase.ExecuteLocalSQL(sql, db.Connection)
+                    Dim rcCreate = LocalDatabase.ExecuteLocalSQL(sql, db.Connection)
+                    If Not rcCreate.Success Then
+                        result.Success = False
+                        result.ErrorContext = rcCreate.ErrorContext
+                        Return result
+                    End If
                 Next
 
                 result.ReplyObject = False
@@ -281,11 +286,11 @@ Public Class AcademicYearTermProxy
                                 updateCommand.Parameters.AddWithValue("@AcademicYearTermDsc", m.AcademicYearTermDsc)
                                 updateCommand.Parameters.AddWithValue("@AcademicYear", m.AcademicYear.ToString)
                                 updateCommand.Parameters.AddWithValue("@TermNo", m.TermNo)
-                                updateCommand.Parameters.AddWithValue("@FromDate", String.Format("{0: yyyy-MM-dd HH:mm:ss.fff}", m.FromDate.ToLocalTime))
-                                updateCommand.Parameters.AddWithValue("@ToDate", String.Format("{0: yyyy-MM-dd HH:mm:ss.fff}", m.ToDate.ToLocalTime))
+                                updateCommand.Parameters.AddWithValue("@FromDate", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.FromDate.ToLocalTime))
+                                updateCommand.Parameters.AddWithValue("@ToDate", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.ToDate.ToLocalTime))
                                 updateCommand.Parameters.AddWithValue("@BreakFromDate", CoreFunctions.SetSQLiteNullable(m.BreakFromDate, "DateTime")) 'NB include this Sqlite nullable transformation for nullable date/numeric values
                                 updateCommand.Parameters.AddWithValue("@BreakToDate", CoreFunctions.SetSQLiteNullable(m.BreakToDate, "DateTime")) 'NB include this Sqlite nullable transformation for nullable date/numeric values
-                                updateCommand.Parameters.AddWithValue("@DefaultFirstSession", String.Format("{0: yyyy-MM-dd HH:mm:ss.fff}", m.DefaultFirstSession.ToLocalTime))
+                                updateCommand.Parameters.AddWithValue("@DefaultFirstSession", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.DefaultFirstSession.ToLocalTime))
                                 updateCommand.Parameters.AddWithValue("@DefaultSessions", m.DefaultSessions)
                                 updateCommand.Parameters.AddWithValue("@BreakFromDate1", CoreFunctions.SetSQLiteNullable(m.BreakFromDate1, "DateTime")) 'NB include this Sqlite nullable transformation for nullable date/numeric values
                                 updateCommand.Parameters.AddWithValue("@BreakToDate1", CoreFunctions.SetSQLiteNullable(m.BreakToDate1, "DateTime")) 'NB include this Sqlite nullable transformation for nullable date/numeric values
@@ -363,10 +368,10 @@ Public Class AcademicYearTermProxy
                                 result.Success = False
                                 result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCommand)
-                                ' Exit For skips the remaining models but still reaches Commit
-                                ' below. Rows written before the failing insert are kept while
-                                ' the result reports failure.
-                                Exit For
+                                ' As with the select and update failures, returning skips
+                                ' Commit, so earlier rows written in this call are rolled back
+                                ' with the transaction.
+                                Return result
 
                             End Try
 
