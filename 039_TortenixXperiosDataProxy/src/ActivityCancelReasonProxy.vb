@@ -72,13 +72,18 @@ Partial Public Class ActivityCancelReasonProxy : Inherits TortenixBaseProxy
                 If dropTable.Success = False Then
                     res.Success = dropTable.Success
                     res.ErrorContext = dropTable.ErrorContext
-                    Return dropTable
+                    Return res
                 End If
             End If
 
             Dim CreateSQL As List(Of String) = ActivityCancelReasonModel.GetCreateSQLite(UseMasterDatabase)
             For Each sql As String In CreateSQL
-                LocalDatabase.ExecuteLocalSQL(sql, db.Connection)
+                Dim createTable As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, db.Connection)
+                If createTable.Success = False Then
+                    res.Success = createTable.Success
+                    res.ErrorContext = createTable.ErrorContext
+                    Return res
+                End If
             Next
 
 
@@ -211,7 +216,7 @@ Partial Public Class ActivityCancelReasonProxy : Inherits TortenixBaseProxy
                                     res.Success = False
                                     res.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                     res.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCommand)
-                                    Exit For
+                                    Return res
                                 End Try
                             End If
 
@@ -223,7 +228,7 @@ Partial Public Class ActivityCancelReasonProxy : Inherits TortenixBaseProxy
                         ' connection string, and the commit below still runs.
                         res.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
                     End Try
-                    ' The fetch and update failures above return before this line. Disposing the
+                    ' The fetch, update and insert failures above return before this line. Disposing the
                     ' uncommitted transaction then rolls back every row written earlier in the
                     ' batch.
                     trans.Commit()
