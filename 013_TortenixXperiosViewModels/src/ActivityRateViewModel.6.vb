@@ -20,6 +20,7 @@ Partial Public Class ActivityRateViewModel
                 ' Update current SQL from Model data
                 If ItemModel.IsAddedOrModifiedOrDeleted() Then
                     oServerReply = Await BeforeUpdateUserCodeAsync()
+                    If oServerReply.Success = False Then Return oServerReply
                     ' UpdateStages goes up before the server call and UpdateProgress after it, so
                     ' the two counters bracket the one update.
                     UpdateStages += 1
@@ -147,7 +148,7 @@ Partial Public Class ActivityRateViewModel
             Dim oDeletedRecord As LKActivityRateViewModel = Nothing
             If LKActivityRateViewModelCollection IsNot Nothing Then
                 oDeletedRecord = LKActivityRateViewModelCollection.VMLK.Where(Function(u) u.ID = Me.ActivityRate).FirstOrDefault
-                Dim oLKModel As LKActivityRateModel = oDeletedRecord.LKActivityRateModel
+                Dim oLKModel As LKActivityRateModel = If(oDeletedRecord Is Nothing, Nothing, oDeletedRecord.LKActivityRateModel)
                 LKActivityRateViewModelCollection.VMLK.Remove(oDeletedRecord)
                 ' Once the last visible entry is removed, the current item is cleared. Otherwise
                 ' only the selection is reset to -1.
