@@ -1266,7 +1266,7 @@ Public Partial Class LibraryItemViewModel
         Get
             ' Compares each enum key with the nullable type. When the type is Nothing or unlisted,
             ' this returns the default pair, with key 0 and value Nothing.
-            Return LibraryItemTypeEnums.Where(Function(x) x.Key = LibraryItemType).FirstOrDefault()
+            Return LibraryItemTypeEnums.Where(Function(x) LibraryItemType.HasValue AndAlso x.Key = LibraryItemType.Value).FirstOrDefault()
         End Get
         Set(value As KeyValuePair(Of LibraryItemModel.LibraryItemTypeEnum, String))
             ' The enum key is stored as its integer value through the LibraryItemType setter,
@@ -1920,6 +1920,7 @@ Partial Public Class LibraryItemViewModel
             ' deleted. The after-process user code still runs on an unchanged save.
             If ItemModel.IsAddedOrModifiedOrDeleted Then
                 ServerReply = Await BeforeUpdateUserCodeAsync()
+                If Not ServerReply.Success Then Return ServerReply
                 'Use the Model's ObjectState to select the action
                 UpdateStages += 1
                 ServerReply = Await Proxy.UpdateLibraryItemModelAsync(ItemModel)
