@@ -403,7 +403,7 @@ Public Class ActivityCancelReasonViewModel
             If LKActivityCancelReasonViewModelCollection IsNot Nothing Then
                 VMModel = LKActivityCancelReasonViewModelCollection.VMLK.Where(Function(m) m.ID = Me.ActivityCancelReason).FirstOrDefault
 
-                Dim LKM = VMModel.LKActivityCancelReasonModel
+                Dim LKM = If(VMModel Is Nothing, Nothing, VMModel.LKActivityCancelReasonModel)
 
                 LKActivityCancelReasonViewModelCollection.VMLK.Remove(VMModel)
                 ' After the removal, an empty filtered list clears the current item; otherwise the
