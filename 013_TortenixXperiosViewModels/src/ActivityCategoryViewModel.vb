@@ -375,7 +375,7 @@ Public Class ActivityCategoryViewModel
             Dim LKViewModel As LKActivityCategoryViewModel = Nothing
             If LKActivityCategoryViewModelCollection IsNot Nothing Then
                 LKViewModel = LKActivityCategoryViewModelCollection.VMLK.Where(Function(fs) fs.ID = Me.ActivityCategory).FirstOrDefault
-                Dim DeletedLKModel As LKActivityCategoryModel = LKViewModel.LKActivityCategoryModel
+                Dim DeletedLKModel As LKActivityCategoryModel = If(LKViewModel Is Nothing, Nothing, LKViewModel.LKActivityCategoryModel)
                 LKActivityCategoryViewModelCollection.VMLK.Remove(LKViewModel)
                 ' After removal the current lookup is cleared if the filtered list is empty;
                 ' otherwise the selection is reset to -1.
