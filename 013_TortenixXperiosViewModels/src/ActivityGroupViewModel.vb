@@ -1095,9 +1095,9 @@ Partial Public Class ActivityGroupViewModel
         ElseIf Me.ItemModel.WasDeleted Then
             If LKActivityGroupViewModelCollection IsNot Nothing Then
                 ' The delete path uses the same by-reference match as the modify path. rec is
-                ' used without a Nothing check, so the entry has to be present in VMLK.
+                ' Nothing when the entry is not in VMLK.
                 Dim rec As LKActivityGroupViewModel = LKActivityGroupViewModelCollection?.VMLK.Where(Function(l) l.LKActivityGroupModel Is Me.LKActivityGroupViewModel.LKActivityGroupModel).FirstOrDefault
-                Dim lk As LKActivityGroupModel = rec.LKActivityGroupModel
+                Dim lk As LKActivityGroupModel = If(rec Is Nothing, Nothing, rec.LKActivityGroupModel)
 
                 LKActivityGroupViewModelCollection.VMLK.Remove(rec)
                 ' The count is taken from VMFilteredLK after the removal from VMLK. An empty
