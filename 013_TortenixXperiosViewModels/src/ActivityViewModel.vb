@@ -1761,7 +1761,7 @@ Partial Public Class ActivityViewModel
             If LKActivityViewModelCollection IsNot Nothing Then
                 ' The entry is removed from the list before the delete sync call below is made.
                 CollViewModel = LKActivityViewModelCollection.VMLK.Where(Function(x) x.ID = Me.Activity).FirstOrDefault
-                Dim Model As Models.LKActivityModel = CollViewModel.LKActivityModel
+                Dim Model As Models.LKActivityModel = If(CollViewModel Is Nothing, Nothing, CollViewModel.LKActivityModel)
                 LKActivityViewModelCollection.VMLK.Remove(CollViewModel)
                 ' After the removal, the current entry is cleared when the filtered list is empty.
                 ' Otherwise the selection is reset to -1.
