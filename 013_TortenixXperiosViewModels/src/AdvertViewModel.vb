@@ -18,7 +18,7 @@ Public Class AdvertViewModel
         Get
             ' FirstOrDefault gives the default pair (zero key, Nothing text) when AdvertType is
             ' Nothing or matches no enum entry.
-            Return AdvertTypeEnums.Where(Function(x) x.Key = AdvertType).FirstOrDefault
+            Return AdvertTypeEnums.Where(Function(x) AdvertType.HasValue AndAlso x.Key = AdvertType.Value).FirstOrDefault
         End Get
         Set(value As KeyValuePair(Of Models.AdvertModel.AdvertTypeEnum, String))
             ' Writing through AdvertType keeps change tracking and the image settings in
@@ -1116,7 +1116,7 @@ Public Class AdvertViewModel
             Dim vm As LKAdvertViewModel = Nothing
             If Not LKAdvertViewModelCollection Is Nothing Then
                 vm = LKAdvertViewModelCollection.VMLK.Where(Function(x) x.ID = Me.AdvertID).FirstOrDefault
-                Dim lkm As Models.LKAdvertModel = vm.LKAdvertModel
+                Dim lkm As Models.LKAdvertModel = If(vm Is Nothing, Nothing, vm.LKAdvertModel)
                 LKAdvertViewModelCollection.VMLK.Remove(vm)
                 ' VMFilteredLK is checked after the removal. When nothing is left, the current
                 ' item is cleared; otherwise the selection is reset with -1.
