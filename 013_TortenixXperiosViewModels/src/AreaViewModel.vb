@@ -361,7 +361,7 @@ ExitSave:
 
       If LKAreaViewModelCollection IsNot Nothing Then
         LKItem = (From A In LKAreaViewModelCollection.VMLK Where A.ID = Me.Area).FirstOrDefault
-        LK = LKItem.LKAreaModel
+        LK = If(LKItem Is Nothing, Nothing, LKItem.LKAreaModel)
         LKAreaViewModelCollection.VMLK.Remove(LKItem)
 
         ' After the removal the current item is cleared if the filtered list is empty. Otherwise
