@@ -657,7 +657,7 @@ End Property
             Dim LKVM As LKAssessmentViewModel = Nothing
             If LKAssessmentViewModelCollection IsNot Nothing Then 
                 LKVM = LKAssessmentViewModelCollection.VMLK.Where(Function(x) x.ID = Me.Assessment).FirstOrDefault() 
-                Dim VMLKModel = LKVM.LKAssessmentModel 'Ensure that the VMLKModel is still available for reporting in the after delete user code
+                Dim VMLKModel = If(LKVM Is Nothing, Nothing, LKVM.LKAssessmentModel) 'Ensure that the VMLKModel is still available for reporting in the after delete user code
                 LKAssessmentViewModelCollection.VMLK.Remove(LKVM) 
                 ' Once the entry is removed, an empty filtered list clears the current entry;
                 ' otherwise the selection is reset to -1.
