@@ -100,7 +100,7 @@ Partial Public Class AuditionViewModel
             Dim SelectedLK_ViewModel As LKAuditionViewModel = Nothing
             If LKAuditionViewModelCollection IsNot Nothing Then
                 SelectedLK_ViewModel = LKAuditionViewModelCollection.VMLK.Where(Function(a) a.LKAuditionModel.Audition = Me.Audition).FirstOrDefault
-                Dim SelectedLKModel As BaseModel = SelectedLK_ViewModel.LKAuditionModel
+                Dim SelectedLKModel As BaseModel = If(SelectedLK_ViewModel Is Nothing, Nothing, SelectedLK_ViewModel.LKAuditionModel)
                 LKAuditionViewModelCollection.VMLK.Remove(SelectedLK_ViewModel)
 
                 ' Emptiness is tested on VMFilteredLK, not VMLK, so the current item is
