@@ -354,7 +354,7 @@ Public Class BookerViewModel
             If LKBookerViewModelCollection Is Nothing Then
             Else
                 LKBookerViewModel = LKBookerViewModelCollection.VMLK.Where(Function(x) x.ID = Booker).FirstOrDefault
-                Dim DeletedRow As LKBookerModel = LKBookerViewModel.LKBookerModel
+                Dim DeletedRow As LKBookerModel = If(LKBookerViewModel Is Nothing, Nothing, LKBookerViewModel.LKBookerModel)
                 LKBookerViewModelCollection.VMLK.Remove(LKBookerViewModel)
                 ' After removal, an empty filtered list clears the current item; otherwise the
                 ' selection is reset with -1.
