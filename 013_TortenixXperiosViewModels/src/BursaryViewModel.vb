@@ -386,7 +386,7 @@ Public Class BursaryViewModel
             Dim LKBursaryViewModel As LKBursaryViewModel = Nothing
             If LKBursaryViewModelCollection IsNot Nothing Then
                 LKBursaryViewModel = LKBursaryViewModelCollection.VMLK.Where(Function(p) p.ID.Equals(Me.Bursary)).FirstOrDefault
-                Dim LKBursaryModel = LKBursaryViewModel.LKBursaryModel
+                Dim LKBursaryModel = If(LKBursaryViewModel Is Nothing, Nothing, LKBursaryViewModel.LKBursaryModel)
                 LKBursaryViewModelCollection.VMLK.Remove(LKBursaryViewModel)
                 ' After the row is removed, the current item is cleared when the filtered list
                 ' is empty. Otherwise only the selection is cleared, by passing -1.
