@@ -768,7 +768,7 @@ Public Class BusinessTypeViewModel
 
 			If LKBusinessTypeViewModelCollection IsNot Nothing Then
 				vmlk = LKBusinessTypeViewModelCollection.VMLK.Where(Function(x) x.ID = Me.BusinessType).FirstOrDefault
-				Dim LK = vmlk.LKBusinessTypeModel
+				Dim LK = If(vmlk Is Nothing, Nothing, vmlk.LKBusinessTypeModel)
 
 				LKBusinessTypeViewModelCollection.VMLK.Remove(vmlk)
 
