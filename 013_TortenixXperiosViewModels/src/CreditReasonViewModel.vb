@@ -430,7 +430,7 @@ Public Class CreditReasonViewModel
                 ' Deleting removes the entry. An empty filtered list then clears the current
                 ' item; otherwise the selection is reset with -1.
                 LViewModel = LKCreditReasonViewModelCollection.VMLK.Where(Function(x) x.ID = Me.CreditReason).FirstOrDefault
-                Dim LKModel As LKCreditReasonModel = LViewModel.LKCreditReasonModel
+                Dim LKModel As LKCreditReasonModel = If(LViewModel Is Nothing, Nothing, LViewModel.LKCreditReasonModel)
 
                 LKCreditReasonViewModelCollection.VMLK.Remove(LViewModel)
                 If LKCreditReasonViewModelCollection.VMFilteredLK.Count = 0 Then
