@@ -66,7 +66,7 @@ Partial Public Class CustomerViewModel
             Dim LKCustomerViewModel As LKCustomerViewModel = Nothing
             If LKCustomerViewModelCollection IsNot Nothing Then
                 LKCustomerViewModel = LKCustomerViewModelCollection.VMLK.Where(Function(x) x.LKCustomerModel.CustomerID = CustomerID).FirstOrDefault
-                With LKCustomerViewModel.LKCustomerModel
+                With If(LKCustomerViewModel Is Nothing, Nothing, LKCustomerViewModel.LKCustomerModel)
                     ' After removal, selection is cleared if the filtered list is empty. Otherwise
                     ' only the selected index is reset to -1.
                     LKCustomerViewModelCollection.VMLK.Remove(LKCustomerViewModel)
