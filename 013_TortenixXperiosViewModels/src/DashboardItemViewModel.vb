@@ -26,7 +26,7 @@ Partial Public Class DashboardItemViewModel
         Get
             ' When no option matches, including when XAxisOperator is Nothing, FirstOrDefault
             ' returns a default pair whose Value is Nothing.
-            Return XAxisOperatorEnums.Where(Function(x) x.Key = XAxisOperator).FirstOrDefault
+            Return XAxisOperatorEnums.Where(Function(x) XAxisOperator.HasValue AndAlso x.Key = XAxisOperator.Value).FirstOrDefault
         End Get
         Set(value As KeyValuePair(Of DashboardItemModel.XAxisOperatorEnum, String))
             ' Stores the enum's underlying number through the XAxisOperator setter, so change
@@ -48,7 +48,7 @@ Partial Public Class DashboardItemViewModel
     Public Property SelectedYAxisOperator As KeyValuePair(Of DashboardItemModel.YAxisOperatorEnum, String)
         Get
             ' A Nothing YAxisOperator matches no option and yields the default pair.
-            Return YAxisOperatorEnums.Where(Function(x) x.Key = YAxisOperator).FirstOrDefault
+            Return YAxisOperatorEnums.Where(Function(x) YAxisOperator.HasValue AndAlso x.Key = YAxisOperator.Value).FirstOrDefault
         End Get
         Set(value As KeyValuePair(Of DashboardItemModel.YAxisOperatorEnum, String))
             ' Goes through the YAxisOperator setter, so the formatted value is refreshed with
@@ -1919,7 +1919,7 @@ Partial Public Class DashboardItemViewModel
             Dim LkViewToRemove As LKDashboardItemViewModel = Nothing
             If LKDashboardItemViewModelCollection IsNot Nothing Then
                 LkViewToRemove = LKDashboardItemViewModelCollection.VMLK.Where(Function(x) x.LKDashboardItemModel.DashboardItem = DashboardItem).FirstOrDefault
-                Dim LkModel = LkViewToRemove.LKDashboardItemModel
+                Dim LkModel = If(LkViewToRemove Is Nothing, Nothing, LkViewToRemove.LKDashboardItemModel)
                 LKDashboardItemViewModelCollection.VMLK.Remove(LkViewToRemove)
                 ' After the removal, an empty filtered view clears the current item. Otherwise
                 ' the selection is reset with an index of -1.
