@@ -618,7 +618,7 @@ Partial Public Class DataPointViewModel
             Dim ViewModel As LKDataPointViewModel = Nothing
             If LKDataPointViewModelCollection IsNot Nothing Then
                 ViewModel = (From DataPoint In LKDataPointViewModelCollection.VMLK Where DataPoint.ID = Me.DataPoint).FirstOrDefault
-                Dim M = ViewModel.LKDataPointModel
+                Dim M = If(ViewModel Is Nothing, Nothing, ViewModel.LKDataPointModel)
                 LKDataPointViewModelCollection.VMLK.Remove(ViewModel)
                 ' Once the entry is removed, the current selection is cleared when the filtered
                 ' list is empty. Otherwise the selection is reset with index -1.
