@@ -444,7 +444,7 @@ Public Class DepartmentViewModel
             If LKDepartmentViewModelCollection IsNot Nothing Then
 
                 LKDepartmentViewModel = LKDepartmentViewModelCollection.VMLK.Where(Function(LK) LK.ID = Me.Department).FirstOrDefault()
-                Dim LookupModel As LKDepartmentModel = LKDepartmentViewModel.LKDepartmentModel
+                Dim LookupModel As LKDepartmentModel = If(LKDepartmentViewModel Is Nothing, Nothing, LKDepartmentViewModel.LKDepartmentModel)
 
                 LKDepartmentViewModelCollection.VMLK.Remove(LKDepartmentViewModel)
                 ' After removal the current item is cleared when the filtered list is empty;
