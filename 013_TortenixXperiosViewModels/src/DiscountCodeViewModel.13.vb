@@ -98,7 +98,7 @@ Partial Public Class DiscountCodeViewModel
             Dim VMLK As LKDiscountCodeViewModel = Nothing
             If LKDiscountCodeViewModelCollection IsNot Nothing Then
                 VMLK = LKDiscountCodeViewModelCollection.VMLK.Where(Function(Row) Row.LKDiscountCodeModel.DiscountCodeID = DiscountCodeID).FirstOrDefault
-                Dim DeletedLKModel = VMLK.LKDiscountCodeModel
+                Dim DeletedLKModel = If(VMLK Is Nothing, Nothing, VMLK.LKDiscountCodeModel)
                 LKDiscountCodeViewModelCollection.VMLK.Remove(VMLK)
                 ' Removing the last visible row clears the current item. Otherwise the selection
                 ' is reset to -1.
