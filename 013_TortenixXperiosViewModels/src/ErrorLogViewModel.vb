@@ -895,7 +895,7 @@ Public Class ErrorLogViewModel
 
 				LKOldErrorLogViewModel = LKErrorLogViewModelCollection.VMLK.Where(Function(VM) VM.ID = ErrorLog).FirstOrDefault
 
-				Dim OldErrorLogModel As LKErrorLogModel = LKOldErrorLogViewModel.LKErrorLogModel
+				Dim OldErrorLogModel As LKErrorLogModel = If(LKOldErrorLogViewModel Is Nothing, Nothing, LKOldErrorLogViewModel.LKErrorLogModel)
 
 				LKErrorLogViewModelCollection.VMLK.Remove(LKOldErrorLogViewModel)
 
