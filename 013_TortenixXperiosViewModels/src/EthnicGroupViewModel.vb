@@ -675,7 +675,7 @@ Partial Public Class EthnicGroupViewModel
             Dim vmlk As LKEthnicGroupViewModel = Nothing
             If LKEthnicGroupViewModelCollection IsNot Nothing Then
                 vmlk = LKEthnicGroupViewModelCollection.VMLK.Where(Function(s) s.ID = EthnicGroup).FirstOrDefault
-                Dim lkmodel = vmlk.LKEthnicGroupModel
+                Dim lkmodel = If(vmlk Is Nothing, Nothing, vmlk.LKEthnicGroupModel)
                 LKEthnicGroupViewModelCollection.VMLK.Remove(vmlk)
                 If LKEthnicGroupViewModelCollection.VMFilteredLK.Count = 0 Then
                     Await LKEthnicGroupViewModelCollection.SetCurrentLKViewModelAsync(Nothing)
