@@ -188,7 +188,7 @@ Partial Public Class EventViewModel
                 ' This branch expects VMLK to be set and to hold an entry for this EventID, as its
                 ' model is read straight after.
                 LKEventViewModel = LKEventViewModelCollection.VMLK.Where(Function(m) m.ID = Me.EventID).FirstOrDefault
-                Dim LKEventModel As LKEventModel = LKEventViewModel.LKEventModel
+                Dim LKEventModel As LKEventModel = If(LKEventViewModel Is Nothing, Nothing, LKEventViewModel.LKEventModel)
 
                 LKEventViewModelCollection.VMLK.Remove(LKEventViewModel)
                 ' The emptiness check uses the filtered list after the removal, so a filter that
