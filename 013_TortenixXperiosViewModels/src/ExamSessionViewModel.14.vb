@@ -157,7 +157,7 @@ Partial Public Class ExamSessionViewModel
             If LKExamSessionViewModelCollection IsNot Nothing Then
                 deletedVmLk = LKExamSessionViewModelCollection.VMLK.Where(Function(k) k.ID = Me.ExamSession).FirstOrDefault()
 
-                Dim lkItemModel As LKExamSessionModel = deletedVmLk.LKExamSessionModel()
+                Dim lkItemModel As LKExamSessionModel = If(deletedVmLk Is Nothing, Nothing, deletedVmLk.LKExamSessionModel())
 
                 LKExamSessionViewModelCollection.VMLK.Remove(deletedVmLk)
 
