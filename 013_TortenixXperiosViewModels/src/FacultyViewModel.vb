@@ -527,7 +527,7 @@ Public Class FacultyViewModel
 
             If LKFacultyViewModelCollection IsNot Nothing Then
                 LK = LKFacultyViewModelCollection.VMLK.Where(Function(l) l.ID = Me.Faculty).FirstOrDefault
-                Dim LKModel = LK.LKFacultyModel
+                Dim LKModel = If(LK Is Nothing, Nothing, LK.LKFacultyModel)
                 LKFacultyViewModelCollection.VMLK.Remove(LK)
                 ' If the filtered list is empty after removal, the current entry is cleared;
                 ' otherwise the selection is reset to -1.
