@@ -443,7 +443,7 @@ Public Class FundingViewModel
             Dim RemovedLK As LKFundingViewModel = Nothing
             If LKFundingViewModelCollection IsNot Nothing
                 RemovedLK=LKFundingViewModelCollection.VMLK.Where(Function (NDV) NDV.ID = Me.Funding).FirstOrDefault
-                Dim ND=RemovedLK.LKFundingModel
+                Dim ND=If(RemovedLK Is Nothing, Nothing, RemovedLK.LKFundingModel)
                 LKFundingViewModelCollection.VMLK.Remove(RemovedLK)
                 ' Once the filtered list is empty, the current item is cleared. Otherwise only the
                 ' selection is cleared.
