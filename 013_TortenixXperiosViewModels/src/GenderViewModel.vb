@@ -665,7 +665,7 @@ Public Class GenderViewModel
             If LKGenderViewModelCollection IsNot Nothing Then
                 _LKViewModel = (From x In LKGenderViewModelCollection.VMLK Where x.ID = Gender).FirstOrDefault
                 ' The lookup model is read before its entry is removed from VMLK.
-                Dim _lkModel As LKGenderModel = _LKViewModel.LKGenderModel
+                Dim _lkModel As LKGenderModel = If(_LKViewModel Is Nothing, Nothing, _LKViewModel.LKGenderModel)
                 LKGenderViewModelCollection.VMLK.Remove(_LKViewModel)
                 ' After the removal, an empty filtered list clears the current item. Otherwise
                 ' the selection index is set to -1, so no row stays selected.
