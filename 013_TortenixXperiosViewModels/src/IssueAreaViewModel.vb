@@ -369,7 +369,7 @@ Partial Public Class IssueAreaViewModel
                 Dim VMLKX As LKIssueAreaViewModel = Nothing
                 If LKIssueAreaViewModelCollection IsNot Nothing Then
                     VMLKX = LKIssueAreaViewModelCollection.VMLK.Where(Function(p) p.ID = Me.IssueArea).FirstOrDefault
-                    Dim LKIssueArea = VMLKX.LKIssueAreaModel
+                    Dim LKIssueArea = If(VMLKX Is Nothing, Nothing, VMLKX.LKIssueAreaModel)
                     LKIssueAreaViewModelCollection.VMLK.Remove(VMLKX)
                     ' After removal, current is cleared when the filtered list is empty;
                     ' otherwise selection is reset with -1.
