@@ -389,7 +389,7 @@ Public Class IssueClassificationViewModel
             Dim DeletedLKViewModel As LKIssueClassificationViewModel = Nothing
             If LKIssueClassificationViewModelCollection IsNot Nothing Then
                 DeletedLKViewModel = LKIssueClassificationViewModelCollection.VMLK.Where(Function(vmlk) vmlk.ID = Me.IssueClassification).FirstOrDefault
-                Dim DeletedLKModel As LKIssueClassificationModel = DeletedLKViewModel.LKIssueClassificationModel
+                Dim DeletedLKModel As LKIssueClassificationModel = If(DeletedLKViewModel Is Nothing, Nothing, DeletedLKViewModel.LKIssueClassificationModel)
                 LKIssueClassificationViewModelCollection.VMLK.Remove(DeletedLKViewModel)
                 ' The filtered list is checked after the removal. When nothing visible remains,
                 ' the current item is cleared; otherwise the selection is reset to -1.
