@@ -124,7 +124,7 @@ Partial Public Class IssueKnownViewModel
                 _CurrentLKModel = LKIssueKnownViewModelCollection.VMLK.Where(Function(x As LKIssueKnownViewModel) x.ID = Me.IssueKnown).FirstOrDefault
                 ' Check if the viewmodels associated with this Model (if any) are attached to this collection.
 
-                Dim _LKModel = _CurrentLKModel.LKIssueKnownModel
+                Dim _LKModel = If(_CurrentLKModel Is Nothing, Nothing, _CurrentLKModel.LKIssueKnownModel)
                 ' Remove this model from the collection
                 LKIssueKnownViewModelCollection.VMLK.Remove(_CurrentLKModel)
                 ' When the filtered list is empty the current lookup is cleared. Otherwise the
