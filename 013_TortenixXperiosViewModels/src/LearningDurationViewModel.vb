@@ -480,7 +480,7 @@ Public Class LearningDurationViewModel
             Dim DeletedLKLearningDurationModel As LKLearningDurationModel = Nothing
             If LKLearningDurationViewModelCollection IsNot Nothing Then
                 DeletedLKLearningDurationVM = LKLearningDurationViewModelCollection.VMLK.Where(Function(x) x.ID = LearningDuration).FirstOrDefault
-                DeletedLKLearningDurationModel = DeletedLKLearningDurationVM.LKLearningDurationModel
+                DeletedLKLearningDurationModel = If(DeletedLKLearningDurationVM Is Nothing, Nothing, DeletedLKLearningDurationVM.LKLearningDurationModel)
                 LKLearningDurationViewModelCollection.VMLK.Remove(DeletedLKLearningDurationVM)
                 ' After removal, an empty filtered list clears the current entry. Otherwise
                 ' the selection is reset to -1.
