@@ -716,7 +716,7 @@ Public Class LeaveReasonViewModel
             Dim VM As LKLeaveReasonViewModel = Nothing
             If LKLeaveReasonViewModelCollection IsNot Nothing Then
                 VM = LKLeaveReasonViewModelCollection.VMLK.Where(Function(x) x.ID = LeaveReason).FirstOrDefault()
-                Dim LKLeaveReasonModel As LKLeaveReasonModel = VM.LKLeaveReasonModel
+                Dim LKLeaveReasonModel As LKLeaveReasonModel = If(VM Is Nothing, Nothing, VM.LKLeaveReasonModel)
                 LKLeaveReasonViewModelCollection.VMLK.Remove(VM)
                 If LKLeaveReasonViewModelCollection.VMFilteredLK.Count() = 0 Then
                     Await LKLeaveReasonViewModelCollection.SetCurrentLKViewModelAsync(Nothing)
