@@ -1015,7 +1015,7 @@ Public Class LeaveRequestInfoViewModel
             Dim LKLeaveRequestInfoViewModel As LKLeaveRequestInfoViewModel = Nothing
             If LKLeaveRequestInfoViewModelCollection IsNot Nothing Then
                 LKLeaveRequestInfoViewModel = LKLeaveRequestInfoViewModelCollection.VMLK.Where(Function(t) t.ID = LeaveRequestInfoID).FirstOrDefault
-                Dim LeaveRequestInfoModel As LKLeaveRequestInfoModel = LKLeaveRequestInfoViewModel.LKLeaveRequestInfoModel
+                Dim LeaveRequestInfoModel As LKLeaveRequestInfoModel = If(LKLeaveRequestInfoViewModel Is Nothing, Nothing, LKLeaveRequestInfoViewModel.LKLeaveRequestInfoModel)
                 LKLeaveRequestInfoViewModelCollection.VMLK.Remove(LKLeaveRequestInfoViewModel)
 
                 ' After removal, an empty filtered list clears the current item. Otherwise -1
