@@ -532,7 +532,7 @@ Public Class LocalAuthorityViewModel
             If (Not LKLocalAuthorityViewModelCollection Is Nothing) Then
                 CurrentLKViewModel = LKLocalAuthorityViewModelCollection.VMLK.Where(Function(LKVM) LKVM.ID = ID).FirstOrDefault()
 
-                LKLocalAuthorityModel = CurrentLKViewModel.LKLocalAuthorityModel
+                LKLocalAuthorityModel = If(CurrentLKViewModel Is Nothing, Nothing, CurrentLKViewModel.LKLocalAuthorityModel)
 
                 LKLocalAuthorityViewModelCollection.VMLK.Remove(CurrentLKViewModel)
 
