@@ -32,7 +32,7 @@ Partial Public Class ContactActivityViewModel
             ' returns a default pair: its Key is the enum's zero value and its text is
             ' Nothing. A lifted comparison against a null Integer? yields Nothing, which Where
             ' treats as no match.
-            Return ContactActivityTypeEnums.Where(Function(x) x.Key = ContactActivityType).FirstOrDefault
+            Return ContactActivityTypeEnums.Where(Function(x) ContactActivityType.HasValue AndAlso x.Key = ContactActivityType.Value).FirstOrDefault
         End Get
         Set(value As KeyValuePair(Of ContactActivityModel.ContactActivityTypeEnum, String))
             ' This writes through the ContactActivityType property rather than the model, so
