@@ -33,7 +33,7 @@ Partial Public Class DLInvoiceLineViewModel
     Get
       ' If SourceType matches no entry, the result is a default KeyValuePair whose Value is
       ' Nothing. Callers must not assume a display text is present.
-      Return SourceTypeEnums.Where(Function(x) x.Key = SourceType).FirstOrDefault()
+      Return SourceTypeEnums.Where(Function(x) SourceType.HasValue AndAlso x.Key = SourceType.Value).FirstOrDefault()
     End Get
   End Property
 
