@@ -20,7 +20,7 @@ Partial Public Class DLInvoiceViewModel
             ' When InvoiceType is Nothing, the lifted comparison is never True. When no enum
             ' member matches, FirstOrDefault also finds nothing. In both cases the result is a
             ' default pair whose Value is Nothing.
-            Return InvoiceTypeEnums.Where(Function(x) x.Key = InvoiceType).FirstOrDefault
+            Return InvoiceTypeEnums.Where(Function(x) InvoiceType.HasValue AndAlso x.Key = InvoiceType.Value).FirstOrDefault
         End Get
     End Property
 
