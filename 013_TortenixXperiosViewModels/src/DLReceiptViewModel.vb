@@ -18,7 +18,7 @@ Partial Public Class DLReceiptViewModel
     Get
       ' If no entry matches ReceiptType, FirstOrDefault returns a default pair whose Value is
       ' Nothing rather than throwing.
-      Return ReceiptTypeEnums.Where(Function(x) x.Key = ReceiptType).FirstOrDefault()
+      Return ReceiptTypeEnums.Where(Function(x) ReceiptType.HasValue AndAlso x.Key = ReceiptType.Value).FirstOrDefault()
     End Get
   End Property
 #End Region
