@@ -17,7 +17,7 @@ Public Class DefaultImageViewModel
         Get
             ' If no entry matches, FirstOrDefault returns a default pair with a Nothing text. A
             ' Nothing type never matches because the lifted comparison is not True.
-            Return DefaultImageTypeEnums.Where(Function(x) x.Key = DefaultImageType).FirstOrDefault
+            Return DefaultImageTypeEnums.Where(Function(x) DefaultImageType.HasValue AndAlso x.Key = DefaultImageType.Value).FirstOrDefault
         End Get
         Set
             ' The enum key widens into Integer?, so it is never Nothing and the setter applies it
