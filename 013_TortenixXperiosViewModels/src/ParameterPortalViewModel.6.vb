@@ -39,6 +39,7 @@ Partial Public Class ParameterPortalViewModel
 
             'Save Here
             TmpReply = Await BeforeUpdateUserCodeAsync()
+            If Not TmpReply.Success Then Return TmpReply
             ' The stage count rises before the server call and progress only after it returns,
             ' so a call that throws leaves progress one behind the stages.
             UpdateStages += 1
