@@ -1029,6 +1029,7 @@ Partial Public Class TeachingContractViewModel
             'Update TeachingContract
             If ItemModel.IsAddedOrModifiedOrDeleted Then
                 ServerReply = Await BeforeUpdateUserCodeAsync()
+                If ServerReply.Success = False Then Return ServerReply
 
                 UpdateStages += 1
                 ServerReply = Await DP.UpdateTeachingContractModelAsync(ItemModel)
