@@ -155,6 +155,10 @@ Partial Public Class SLAViewModel
             Dim repC = Await SchoolViewModel.ContactActivityViewModelCollection.AddContactActivityViewModelAsync(XperiosViewModel.CurrentUserModel.UserID, FromEmail, ToEmail, subject,
                                                                   MessageContentTemplateModel.MessageContentTypeEnum.EmailBody, SchoolViewModel.ContactViewModel.ID,
                                                                   RecipientID, Nothing, content, CommunicationInfoModel.CommunicationLinkTypeEnum.RequestSLASigning, Me.SLA, Nothing, Nothing)
+            If Not repC.Success Then
+                BaseViewModel.DisplayErrorMessage("Request SLA Signing - Add Contact Activity", repC.ErrorContext.Message)
+                Return repC
+            End If
             ' The root is flagged as modified only on the path where the web link was stored.
             SchoolViewModel.RootViewModel.Modified = True
         Else
