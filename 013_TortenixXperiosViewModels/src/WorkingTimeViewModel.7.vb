@@ -368,7 +368,7 @@ Partial Public Class WorkingTimeViewModel
                 ' returned.
                 Return "01-Jan-2000"
             End If
-            Return ContactID_ContactLK?.CreatedDate
+            Return If(ContactID_ContactLK?.CreatedDate, Date.MinValue)
         End Get
     End Property
 
@@ -495,7 +495,7 @@ Partial Public Class WorkingTimeViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 0
             End If
-            Return ContactID_ContactLK?.ContactCategory
+            Return If(ContactID_ContactLK?.ContactCategory, 0)
         End Get
     End Property
 
@@ -942,7 +942,7 @@ Partial Public Class WorkingTimeViewModel
                 ' as empty in the designer.
                 Return 1
             End If
-            Return ContactID_ContactLK?.Longitude
+            Return If(ContactID_ContactLK?.Longitude, 0F)
         End Get
     End Property
 
