@@ -145,7 +145,7 @@ Partial Public Class TeacherViewModel
                 End If
                 If (LineManager_EWCRegistrationCategory And 512) = 512 Then
                     If values <> "" Then values = values & " And "
-                    values = values & "ndependent School Learning Support Worker"
+                    values = values & "Independent School Learning Support Worker"
                 End If
                 If (LineManager_EWCRegistrationCategory And 64) = 64 Then
                     If values <> "" Then values = values & " And "
