@@ -67,7 +67,7 @@ Partial Public MustInherit Class BaseProxy
                                 ' For example, an empty 404 body gives "Http Error 404 -
                                 ' NotFound".
                                 If result Is Nothing OrElse result = "" Then
-                                    reply.ErrorContext = New ErrorContext("Http Error " & response.StatusCode & " - " & response.StatusCode.ToString, "", "") With {.AdditionalInformation = response.RequestMessage.ToString(), .MethodName = url}
+                                    reply.ErrorContext = New ErrorContext("Http Error " & response.StatusCode & " - " & response.StatusCode.ToString, "", "") With {.AdditionalInformation = response.RequestMessage.Method.ToString() & " " & response.RequestMessage.RequestUri.ToString(), .MethodName = url}
                                 Else
                                     ' A body that is not JSON throws here and ends up in the
                                     ' Catch below.
@@ -153,7 +153,7 @@ Partial Public MustInherit Class BaseProxy
 
                                 ' In VB a Nothing string compares equal to "".
                                 If result = "" Then
-                                    reply.ErrorContext = New ErrorContext("Http Error " & response.StatusCode & " - " & response.StatusCode.ToString, "", "") With {.AdditionalInformation = response.RequestMessage.ToString(), .MethodName = url}
+                                    reply.ErrorContext = New ErrorContext("Http Error " & response.StatusCode & " - " & response.StatusCode.ToString, "", "") With {.AdditionalInformation = response.RequestMessage.Method.ToString() & " " & response.RequestMessage.RequestUri.ToString(), .MethodName = url}
                                 Else
                                     Dim o = JsonConvert.DeserializeObject(result)
                                     reply.ErrorContext = New ErrorContext(JsonConvert.SerializeObject(o, Formatting.Indented), "", "") With {.MethodName = url}
