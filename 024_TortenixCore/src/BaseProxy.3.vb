@@ -72,7 +72,7 @@ Partial Public MustInherit Class BaseProxy
                                     ' its name. For example, 500 gives "Http Error 500 -
                                     ' InternalServerError".
                                     ReplyContext.ErrorContext = New ErrorContext("Http Error " & rep.StatusCode & " - " & rep.StatusCode.ToString, "", "") With {
-                                                .AdditionalInformation = rep.RequestMessage.ToString(),
+                                                .AdditionalInformation = rep.RequestMessage.Method.ToString() & " " & rep.RequestMessage.RequestUri.ToString(),
                                                 .MethodName = queryString
                                             }
                                 Else
@@ -166,7 +166,7 @@ Partial Public MustInherit Class BaseProxy
 
                                 If String.IsNullOrEmpty(errorString) Then
                                     ReplyContext.ErrorContext = New ErrorContext("Http Error " & rep.StatusCode & " - " & rep.StatusCode.ToString, "", "") With {
-                                                .AdditionalInformation = rep.RequestMessage.ToString(),
+                                                .AdditionalInformation = rep.RequestMessage.Method.ToString() & " " & rep.RequestMessage.RequestUri.ToString(),
                                                 .MethodName = queryString
                                             }
                                 Else
