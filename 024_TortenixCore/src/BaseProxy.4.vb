@@ -66,7 +66,7 @@ Partial Public MustInherit Class BaseProxy
                                 ' StatusCode is written first as its number, then as its name,
                                 ' e.g. "Http Error 404 - NotFound".
                                 result.ErrorContext = New ErrorContext("Http Error " & httpResponse.StatusCode & " - " & httpResponse.StatusCode.ToString, "", "") With {
-                                    .AdditionalInformation = httpResponse.RequestMessage.ToString,
+                                    .AdditionalInformation = httpResponse.RequestMessage.Method.ToString & " " & httpResponse.RequestMessage.RequestUri.ToString,
                                     .MethodName = Api
                                 }
                             Else
@@ -141,7 +141,7 @@ Partial Public MustInherit Class BaseProxy
                                 Dim body As String = Await resp.Content.ReadAsStringAsync.ConfigureAwait(False)
                                 If body Is Nothing OrElse body = "" Then
                                     response.ErrorContext = New ErrorContext("Http Error " & resp.StatusCode & " - " & resp.StatusCode.ToString, "", "") With {
-                                        .AdditionalInformation = resp.RequestMessage.ToString,
+                                        .AdditionalInformation = resp.RequestMessage.Method.ToString & " " & resp.RequestMessage.RequestUri.ToString,
                                         .MethodName = url
                                     }
                                 Else
