@@ -68,7 +68,7 @@ Partial Public MustInherit Class BaseProxy
                                 Case Nothing, ""
                                     ' Example: an empty 404 body gives "Http Error 404 -
                                     ' NotFound".
-                                    model.ErrorContext = New ErrorContext("Http Error " & CInt(res.StatusCode) & " - " & res.StatusCode.ToString, "", "") With {.AdditionalInformation = res.RequestMessage.ToString, .MethodName = methodName}
+                                    model.ErrorContext = New ErrorContext("Http Error " & CInt(res.StatusCode) & " - " & res.StatusCode.ToString, "", "") With {.AdditionalInformation = res.RequestMessage.Method.ToString & " " & res.RequestMessage.RequestUri.ToString, .MethodName = methodName}
                                 Case Else
                                     ' The body is parsed and then re-indented. A body that is not
                                     ' JSON throws here, and the Catch below handles it.
@@ -143,7 +143,7 @@ Partial Public MustInherit Class BaseProxy
                             Dim content = Await res.Content.ReadAsStringAsync().ConfigureAwait(False)
                             Select Case content
                                 Case Nothing, ""
-                                    model.ErrorContext = New ErrorContext("Http Error " & CInt(res.StatusCode) & " - " & res.StatusCode.ToString, "", "") With {.AdditionalInformation = res.RequestMessage.ToString, .MethodName = methodName}
+                                    model.ErrorContext = New ErrorContext("Http Error " & CInt(res.StatusCode) & " - " & res.StatusCode.ToString, "", "") With {.AdditionalInformation = res.RequestMessage.Method.ToString & " " & res.RequestMessage.RequestUri.ToString, .MethodName = methodName}
                                 Case Else
                                     Dim output = JsonConvert.DeserializeObject(content)
                                     model.ErrorContext = New ErrorContext(JsonConvert.SerializeObject(output, Formatting.Indented), "", "") With {.MethodName = methodName}
