@@ -184,7 +184,7 @@ Public Class TortenixBaseProxy
                                 Dim WSJson As String = Await Response.Content.ReadAsStringAsync.ConfigureAwait(False)
                                 If WSJson Is Nothing OrElse WSJson = "" Then
                                     Reply.ErrorContext = New Xperios.Core.ErrorContext("Http Error " & Response.StatusCode & " - " & Response.StatusCode.ToString, "", "")
-                                    Reply.ErrorContext.AdditionalInformation = Response.RequestMessage.ToString
+                                    Reply.ErrorContext.AdditionalInformation = Response.RequestMessage.Method.ToString & " " & Response.RequestMessage.RequestUri.ToString
                                     Reply.ErrorContext.MethodName = URL
                                 Else
                                     ' The error body is parsed and re-serialised indented for
@@ -257,7 +257,7 @@ Public Class TortenixBaseProxy
                                 Dim WSJson As String = Await Response.Content.ReadAsStringAsync.ConfigureAwait(False)
                                 If WSJson Is Nothing OrElse WSJson = "" Then
                                     Reply.ErrorContext = New Xperios.Core.ErrorContext("Http Error " & Response.StatusCode & " - " & Response.StatusCode.ToString, "", "")
-                                    Reply.ErrorContext.AdditionalInformation = Response.RequestMessage.ToString
+                                    Reply.ErrorContext.AdditionalInformation = Response.RequestMessage.Method.ToString & " " & Response.RequestMessage.RequestUri.ToString
                                     Reply.ErrorContext.MethodName = URL
                                 Else
                                     Dim errObj As Object = JsonConvert.DeserializeObject(WSJson)
@@ -308,7 +308,7 @@ Public Class TortenixBaseProxy
                                 Dim WSJson As String = Await Response.Content.ReadAsStringAsync.ConfigureAwait(False)
                                 If WSJson Is Nothing OrElse WSJson = "" Then
                                     Reply.ErrorContext = New Xperios.Core.ErrorContext("Http Error " & Response.StatusCode & " - " & Response.StatusCode.ToString, "", "")
-                                    Reply.ErrorContext.AdditionalInformation = Response.RequestMessage.ToString
+                                    Reply.ErrorContext.AdditionalInformation = Response.RequestMessage.Method.ToString & " " & Response.RequestMessage.RequestUri.ToString
                                     Reply.ErrorContext.MethodName = URL
                                 Else
                                     Dim errObj As Object = JsonConvert.DeserializeObject(WSJson)
@@ -418,7 +418,7 @@ Public Class TortenixBaseProxy
                             Dim WSJson As String = Await Response.Content.ReadAsStringAsync.ConfigureAwait(False)
                             If WSJson Is Nothing OrElse WSJson = "" Then
                                 Reply.ErrorContext = New Xperios.Core.ErrorContext("Http Error " & Response.StatusCode & " - " & Response.StatusCode.ToString, "", "")
-                                Reply.ErrorContext.AdditionalInformation = Response.RequestMessage.ToString
+                                Reply.ErrorContext.AdditionalInformation = Response.RequestMessage.Method.ToString & " " & Response.RequestMessage.RequestUri.ToString
                                 Reply.ErrorContext.MethodName = URL
                             Else
                                 Dim errObj As Object = JsonConvert.DeserializeObject(WSJson)
