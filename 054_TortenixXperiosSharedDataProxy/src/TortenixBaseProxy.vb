@@ -215,7 +215,7 @@ Public Class TortenixBaseProxy
                                 Else
                                     ' With an empty body the message is built from the status,
                                     ' e.g. "Http Error 500 - InternalServerError".
-                                    ReplyContext.ErrorContext = New ErrorContext($"Http Error {CInt(ReplyFromServer.StatusCode)} - {ReplyFromServer.StatusCode.ToString}", "", "") With {.AdditionalInformation = ReplyFromServer.RequestMessage.ToString, .MethodName = FullMethodName}
+                                    ReplyContext.ErrorContext = New ErrorContext($"Http Error {CInt(ReplyFromServer.StatusCode)} - {ReplyFromServer.StatusCode.ToString}", "", "") With {.AdditionalInformation = ReplyFromServer.RequestMessage.Method.ToString & " " & ReplyFromServer.RequestMessage.RequestUri.ToString, .MethodName = FullMethodName}
                                 End If
                                 Exit For
                             End If
@@ -291,7 +291,7 @@ Public Class TortenixBaseProxy
                                     Dim AppError As Object = JsonConvert.DeserializeObject(JsonReply)
                                     ReplyContext.ErrorContext = New ErrorContext(JsonConvert.SerializeObject(AppError, Formatting.Indented), "", "") With {.MethodName = FullMethodName}
                                 Else
-                                    ReplyContext.ErrorContext = New ErrorContext($"Http Error {CInt(ReplyFromServer.StatusCode)} - {ReplyFromServer.StatusCode.ToString}", "", "") With {.AdditionalInformation = ReplyFromServer.RequestMessage.ToString, .MethodName = FullMethodName}
+                                    ReplyContext.ErrorContext = New ErrorContext($"Http Error {CInt(ReplyFromServer.StatusCode)} - {ReplyFromServer.StatusCode.ToString}", "", "") With {.AdditionalInformation = ReplyFromServer.RequestMessage.Method.ToString & " " & ReplyFromServer.RequestMessage.RequestUri.ToString, .MethodName = FullMethodName}
                                 End If
                                 Exit For
                             End If
@@ -357,7 +357,7 @@ Public Class TortenixBaseProxy
                                     Dim AppError As Object = JsonConvert.DeserializeObject(JsonReply)
                                     ReplyContext.ErrorContext = New ErrorContext(JsonConvert.SerializeObject(AppError, Formatting.Indented), "", "") With {.MethodName = FullMethodName}
                                 Else
-                                    ReplyContext.ErrorContext = New ErrorContext($"Http Error {CInt(ReplyFromServer.StatusCode)} - {ReplyFromServer.StatusCode.ToString}", "", "") With {.AdditionalInformation = ReplyFromServer.RequestMessage.ToString, .MethodName = FullMethodName}
+                                    ReplyContext.ErrorContext = New ErrorContext($"Http Error {CInt(ReplyFromServer.StatusCode)} - {ReplyFromServer.StatusCode.ToString}", "", "") With {.AdditionalInformation = ReplyFromServer.RequestMessage.Method.ToString & " " & ReplyFromServer.RequestMessage.RequestUri.ToString, .MethodName = FullMethodName}
                                 End If
                                 Exit For
                             End If
