@@ -172,7 +172,7 @@ Partial Public Class ActivityPlanProxy
                                 SQlite_UpdateRows.Parameters.AddWithValue("@ServiceType", abmRecord.ServiceType.ToString)
                                 SQlite_UpdateRows.Parameters.AddWithValue("@Debtor", Core.CoreFunctions.SetSQLiteNullable(abmRecord.Debtor, "Guid"))
                                 SQlite_UpdateRows.Parameters.AddWithValue("@VenueID", Core.CoreFunctions.SetSQLiteNullable(abmRecord.VenueID, "Guid"))
-                                SQlite_UpdateRows.Parameters.AddWithValue("@StartDate", String.Format("{0: yyyy-MM-dd HH:mm:ss.fff}", abmRecord.StartDate.ToLocalTime))
+                                SQlite_UpdateRows.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", abmRecord.StartDate.ToLocalTime))
                                 SQlite_UpdateRows.Parameters.AddWithValue("@EndDate", Core.CoreFunctions.SetSQLiteNullable(abmRecord.EndDate, "DateTime"))
                                 SQlite_UpdateRows.Parameters.AddWithValue("@Activity", abmRecord.Activity.ToString)
                                 SQlite_UpdateRows.Parameters.AddWithValue("@GroupID", Core.CoreFunctions.SetSQLiteNullable(abmRecord.GroupID, "Guid"))
