@@ -70,7 +70,7 @@ Public Class ActivityCategoryProxy
           If Not ExecRes.Success Then
             res.Success = False
             res.ErrorContext = ExecRes.ErrorContext
-            Return ExecRes
+            Return res
           End If
         End If
 
