@@ -65,7 +65,7 @@ Public Sub New()
                     If DropRC.Success = False Then
                         rc.Success = False
                         rc.ErrorContext = DropRC.ErrorContext
-                        Return DropRC
+                        Return rc
                     End If
 
                 End If
