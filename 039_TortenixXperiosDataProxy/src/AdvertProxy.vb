@@ -48,7 +48,7 @@ Partial Public Class AdvertProxy
                     If dropResponse.Success = False Then
                         Reply.Success = False
                         Reply.ErrorContext = dropResponse.ErrorContext
-                        Return dropResponse
+                        Return Reply
                     End If
 
                 End If
