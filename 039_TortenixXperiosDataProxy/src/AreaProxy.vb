@@ -61,7 +61,7 @@ Public Class AreaProxy
 					If vDropReply.Success = False Then
 						vReply.Success = False
 						vReply.ErrorContext = vDropReply.ErrorContext
-						Return vDropReply
+						Return vReply
 					End If
 
 				End If
