@@ -58,7 +58,7 @@ Inherits TortenixBaseProxy
                     If Not dropReply.Success Then
                         errorReply.Success = False
                         errorReply.ErrorContext = dropReply.ErrorContext
-                        Return dropReply
+                        Return errorReply
                     End If
                 End If
                 ' Each statement of the create script runs on its own, on the same connection.
