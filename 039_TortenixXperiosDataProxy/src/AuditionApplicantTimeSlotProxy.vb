@@ -77,7 +77,7 @@ Public Class AuditionApplicantTimeSlotProxy
                     If Not dropReply.Success Then
                         objReply.Success = False
                         objReply.ErrorContext = dropReply.ErrorContext
-                        Return dropReply
+                        Return objReply
                     End If
                 End If
                 Dim createSQLs = AuditionApplicantTimeSlotModel.GetCreateSQLite(UseMasterDatabase)
