@@ -91,7 +91,7 @@ Public Class AuditionExamBoardProxy
                     If Not DropReply.Success Then
                         rc.Success = False
                         rc.ErrorContext = DropReply.ErrorContext
-                        Return DropReply
+                        Return rc
                     End If
                 End If
 
