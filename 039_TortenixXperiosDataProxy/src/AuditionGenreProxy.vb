@@ -56,7 +56,7 @@ Public Class AuditionGenreProxy
                     If Not rplDrop.Success Then
                         rpl.Success = False
                         rpl.ErrorContext = rplDrop.ErrorContext
-                        Return rplDrop
+                        Return rpl
                     End If
                 End If
                 Dim sql As List(Of String) = AuditionGenreModel.GetCreateSQLite(Me.UseMasterDatabase)
