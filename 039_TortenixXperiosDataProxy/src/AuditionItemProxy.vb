@@ -59,7 +59,7 @@ Partial Public Class AuditionItemProxy
 					If Not serverRCDropTable.Success Then
 						sRetVal.Success = False
 						sRetVal.ErrorContext = serverRCDropTable.ErrorContext
-						Return serverRCDropTable
+						Return sRetVal
 					End If
 				End If
 
