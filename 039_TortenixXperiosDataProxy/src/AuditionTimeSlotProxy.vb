@@ -73,7 +73,7 @@ Partial Public Class AuditionTimeSlotProxy
                     If Not dropresponse.Success Then
                         result.Success = False
                         result.ErrorContext = dropresponse.ErrorContext
-                        Return dropresponse
+                        Return result
                     End If
 
                 End If
