@@ -58,7 +58,7 @@ Public Class BookerProxy
 						'Failed to drop table
 						ServerReply.Success = False
 						ServerReply.ErrorContext = DropReply.ErrorContext
-						Return DropReply
+						Return ServerReply
 					End If
 				End If
 
