@@ -69,7 +69,7 @@ Public Class CardTransactionProxy
                     If l_dropped.Success = False Then
                         l_reply.Success = False
                         l_reply.ErrorContext = l_dropped.ErrorContext
-                        Return l_dropped
+                        Return l_reply
                     End If
                 End If
 
