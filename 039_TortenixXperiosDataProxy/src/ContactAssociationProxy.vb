@@ -68,7 +68,7 @@ Public Class ContactAssociationProxy
                         replyContext.Success = False
                         replyContext.ErrorContext = rc2.ErrorContext
 
-                        Return rc2
+                        Return replyContext
                     End If
                 End If
                 Dim CreateTableSQL As List(Of String) = ContactAssociationModel.GetCreateSQLite(UseMasterDatabase)
