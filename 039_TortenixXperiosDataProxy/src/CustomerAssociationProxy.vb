@@ -69,7 +69,7 @@ Public Class CustomerAssociationProxy
                     If Not dbReply.Success Then
                         reply.Success = False
                         reply.ErrorContext = dbReply.ErrorContext
-                        Return dbReply
+                        Return reply
                     End If
                 End If
                 For Each itm As String In CustomerAssociationModel.GetCreateSQLite(UseMasterDatabase)
