@@ -71,7 +71,7 @@ Partial Public Class DLAdjustmentProxy
 					If CmdResult.Success = False Then
 						ReturnValue.Success = False
 						ReturnValue.ErrorContext = CmdResult.ErrorContext
-						Return CmdResult
+						Return ReturnValue
 					End If
 				End If
 				' The create statements are requested with the same master flag that chose the
