@@ -58,7 +58,7 @@ Partial Public Class DLInvoiceProxy
                 If dbdt.Success = False Then
                     retVal.Success = False
                     retVal.ErrorContext = dbdt.ErrorContext
-                    Return dbdt
+                    Return retVal
                 End If
             End If
 
