@@ -66,7 +66,7 @@ Public Class DLJournalProxy
                     If dropTable.Success = False Then
                         objectReply.Success = False
                         objectReply.ErrorContext = dropTable.ErrorContext
-                        Return dropTable
+                        Return objectReply
                     End If
                 End If
                 Dim createStatement As List(Of String) = Models.DLJournalModel.GetCreateSQLite(Me.UseMasterDatabase)
