@@ -79,7 +79,7 @@ Partial Public Class DLReceiptProxy
                         result.ErrorContext = iDrop.ErrorContext
 
 
-                        Return (iDrop)
+                        Return (result)
                     End If
                 End If
 
