@@ -67,7 +67,7 @@ Public Class DashboardItemProxy
                     If Not dropResults.Success Then
                         returnValue.Success = False
                         returnValue.ErrorContext = dropResults.ErrorContext
-                        Return dropResults
+                        Return returnValue
                     End If
                 End If
 
