@@ -84,7 +84,7 @@ Public Class DashboardPartProxy
                     If Not rReplyContext.Success Then
                         ServerReplyContext.Success = False
                         ServerReplyContext.ErrorContext = rReplyContext.ErrorContext
-                        Return rReplyContext
+                        Return ServerReplyContext
                     End If
 
                 End If
