@@ -74,7 +74,7 @@ Public Class DataPointEventProxy
                     If dropSQLContext.Success = False Then
                         ModelReply.Success = False
                         ModelReply.ErrorContext = dropSQLContext.ErrorContext
-                        Return dropSQLContext
+                        Return ModelReply
                     End If
                 End If
 
