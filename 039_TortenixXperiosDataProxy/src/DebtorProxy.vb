@@ -89,7 +89,7 @@ Partial Public Class DebtorProxy
                     If dres.Success = False Then
                         res.Success = False
                         res.ErrorContext = dres.ErrorContext
-                        Return dres
+                        Return res
                     End If
                 End If
                 Dim cres As List(Of String) = DebtorModel.GetCreateSQLite(UseMasterDatabase)
