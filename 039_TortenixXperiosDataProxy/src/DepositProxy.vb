@@ -66,7 +66,7 @@ Public Class DepositProxy
                     If Not dcontext.Success Then
                         rContext.Success = False
                         rContext.ErrorContext = dcontext.ErrorContext
-                        Return dcontext
+                        Return rContext
                     End If
                 End If
 
