@@ -61,7 +61,7 @@ Public Class DisabilityProxy
                     If Not objReply.Success Then
                         sro.Success = False
                         sro.ErrorContext = objReply.ErrorContext
-                        Return objReply
+                        Return sro
                     End If
                 End If
 
