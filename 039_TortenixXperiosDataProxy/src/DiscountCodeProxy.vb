@@ -79,7 +79,7 @@ Public Class DiscountCodeProxy
 					If Not reply.Success Then
 						Retval.Success = False
 						Retval.ErrorContext = reply.ErrorContext
-						Return reply
+						Return Retval
 					End If
 				End If
 
