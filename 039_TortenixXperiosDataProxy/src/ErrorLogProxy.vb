@@ -78,7 +78,7 @@ Public Class ErrorLogProxy
                         _Response.ErrorContext = _dropTableReply.ErrorContext
                         ' Stops before any create statement runs, so a failed drop leaves the
                         ' old table in place.
-                        Return _dropTableReply
+                        Return _Response
                     End If
                 End If
                 '               Create table because it wasn't already present.
