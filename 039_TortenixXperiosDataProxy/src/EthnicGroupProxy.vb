@@ -96,8 +96,8 @@ Public Class EthnicGroupProxy
                     If Not srDropCreate.Success Then
                         srValidate.Success = False
                         srValidate.ErrorContext = srDropCreate.ErrorContext
-                        ' The drop's own reply is returned, carrying Success False and its error.
-                        Return srDropCreate
+                        ' The prepared reply is returned, carrying Success False and the drop's error.
+                        Return srValidate
                     End If
                 End If
 
