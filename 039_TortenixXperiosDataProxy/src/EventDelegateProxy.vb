@@ -79,7 +79,7 @@ Partial Public Class EventDelegateProxy
 					If Not sr.Success Then
 						sre.Success = False
 						sre.ErrorContext = sr.ErrorContext
-						Return DirectCast(DirectCast(sr, Object), ServerObjectReplyContext(Of Boolean))
+						Return sre
 					End If
 				End If
 				' The master flag is passed on so the created table carries the same name that
