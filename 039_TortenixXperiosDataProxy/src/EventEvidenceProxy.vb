@@ -73,7 +73,7 @@ Public Class EventEvidenceProxy
                     If sr.Success = False Then
                         lResponse.Success = False
                         lResponse.ErrorContext = sr.ErrorContext
-                        Return sr
+                        Return lResponse
                     End If
                 End If
 
