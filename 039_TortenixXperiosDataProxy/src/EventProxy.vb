@@ -63,7 +63,7 @@ Partial Public Class EventProxy
                     If Not Res.Success Then
                         ReturnVal.Success = False
                         ReturnVal.ErrorContext = Res.ErrorContext
-                        Return Res
+                        Return ReturnVal
                     End If
                 End If
 
