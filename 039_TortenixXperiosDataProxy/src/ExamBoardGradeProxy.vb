@@ -60,7 +60,7 @@ Public Class ExamBoardGradeProxy
                     If Not dropCommand.Success Then
                         tableReply.Success = False
                         tableReply.ErrorContext = dropCommand.ErrorContext
-                        Return dropCommand
+                        Return tableReply
                     End If
                 End If
                 ' The create statements run against a database where this table no longer exists.
