@@ -70,7 +70,7 @@ Partial Public Class ExamBoardSubjectProxy
                     Dim mySSR As ServerReplyContext = LocalDatabase.ExecuteLocalSQL($"Drop table {myTable}", mySQLite.Connection)
                     If Not mySSR.Success Then
                         mySR.Success = False : mySR.ErrorContext = mySSR.ErrorContext
-                        Return mySSR
+                        Return mySR
                     End If
 
 
