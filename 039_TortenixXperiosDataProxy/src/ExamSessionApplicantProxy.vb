@@ -78,7 +78,7 @@ Partial Public Class ExamSessionApplicantProxy
 
 						' If the drop fails, that reply goes back unchanged and no create
 						' statements run.
-						Return srtable
+						Return _rp
 					End If
 
 				End If
