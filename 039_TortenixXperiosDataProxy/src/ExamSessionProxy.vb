@@ -71,7 +71,7 @@ Public Class ExamSessionProxy
                     If Not DropTableReply.Success Then
                         reply.Success = False
                         reply.ErrorContext = DropTableReply.ErrorContext
-                        Return DropTableReply
+                        Return reply
                     End If
                 End If
                 Dim sqll As List(Of String) = Models.ExamSessionModel.GetCreateSQLite(UseMasterDatabase)
