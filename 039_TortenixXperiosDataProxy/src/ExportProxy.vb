@@ -55,7 +55,7 @@ Partial Public Class ExportProxy
                         'return the error
                         lrc.Success = False
                         lrc.ErrorContext = rc.ErrorContext
-                        Return rc
+                        Return lrc
                     End If
                 End If
                 'create the table
