@@ -63,7 +63,7 @@ Public Class GenreProxy
                 If tablereply.Success = False Then
                     rvalue.Success = False
                     rvalue.ErrorContext = tablereply.ErrorContext
-                    Return tablereply
+                    Return rvalue
                 End If
             End If
             Dim sqlList As List(Of String) = GenreModel.GetCreateSQLite(Me.UseMasterDatabase)
