@@ -63,8 +63,8 @@ Public Class GroupEquipmentProxy
                     If Not dropReply.Success Then
                         Result.Success = False
                         Result.ErrorContext = dropReply.ErrorContext
-                        ' Returns the drop failure's own reply and skips creating the table.
-                        Return dropReply
+                        ' Returns the prepared failure reply and skips creating the table.
+                        Return Result
                     End If
                 End If
 
