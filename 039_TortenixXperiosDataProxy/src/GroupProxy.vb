@@ -67,7 +67,7 @@ Partial Public Class GroupProxy
 					If Not dropTableReply.Success Then
 						value.Success = False
 						value.ErrorContext = dropTableReply.ErrorContext
-						Return dropTableReply
+						Return value
 					End If
 				End If
 
