@@ -65,7 +65,7 @@ Public Class GroupSubjectProxy
                     If Not dropr.Success Then
                         output.Success = False
                         output.ErrorContext = dropr.ErrorContext
-                        Return dropr
+                        Return output
                     End If
                 End If
                 ' GetCreateSQLite is given the same master flag, so the statements are expected to
