@@ -53,7 +53,7 @@ Public Class HireAssignmentProxy
                     If resDrop.Success = False Then
                         err.Success = False
                         err.ErrorContext = resDrop.ErrorContext
-                        Return resDrop
+                        Return err
                     End If
                 End If
                 Dim statements As List(Of String) = HireAssignmentModel.GetCreateSQLite(UseMasterDatabase)
