@@ -89,9 +89,9 @@ Partial Public Class HireProxy
                         ''Something has gone proper wrong - abort
                         SROC.Success = False
                         SROC.ErrorContext = DropCheck.ErrorContext
-                        ' When the drop fails, the drop's own reply is returned and no create
+                        ' When the drop fails, the prepared reply is returned and no create
                         ' statements run.
-                        Return DropCheck
+                        Return SROC
                     End If
                 End If
                 ''Create
