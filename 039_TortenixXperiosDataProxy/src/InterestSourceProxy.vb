@@ -61,7 +61,7 @@ Partial Public Class InterestSourceProxy : Inherits TortenixBaseProxy
           If Not DropReply.Success Then
             Reply.Success = False
             Reply.ErrorContext = DropReply.ErrorContext
-            Return DropReply
+            Return Reply
           End If
         End If
         ' The create statements run in list order, so any later statement can depend on an earlier
