@@ -62,7 +62,7 @@ Public Class IssueEventProxy
                     If DeleteR.Success = False Then
                         RC.Success = False
                         RC.ErrorContext = DeleteR.ErrorContext
-                        Return DeleteR
+                        Return RC
                     End If
                 End If
 
