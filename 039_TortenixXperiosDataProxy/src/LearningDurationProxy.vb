@@ -66,7 +66,7 @@ Public Class LearningDurationProxy
                     If (DropTableResponse.Success = False) Then
                         Context.Success = False
                         Context.ErrorContext = DropTableResponse.ErrorContext
-                        Return DropTableResponse
+                        Return Context
                     End If
                 End If
 
