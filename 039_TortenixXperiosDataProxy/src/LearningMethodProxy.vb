@@ -69,7 +69,7 @@ Partial Public Class LearningMethodProxy
                     If Not lDropRes.Success Then
                         lResults.Success = False
                         lResults.ErrorContext = lDropRes.ErrorContext
-                        Return lDropRes
+                        Return lResults
                     End If
                 End If
 
