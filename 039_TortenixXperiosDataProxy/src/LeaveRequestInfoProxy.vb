@@ -70,7 +70,7 @@ Public Class LeaveRequestInfoProxy
                     If Not DropTableReply.Success Then
                         ReturnObject.Success = False
                         ReturnObject.ErrorContext = DropTableReply.ErrorContext
-                        Return DropTableReply
+                        Return ReturnObject
                     End If
                 End If
                 'create the table
