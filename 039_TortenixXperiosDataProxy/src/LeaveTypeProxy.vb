@@ -62,7 +62,7 @@ Partial Public Class LeaveTypeProxy
                     If dsr.Success = False Then
                         sror.Success = False
                         sror.ErrorContext = dsr.ErrorContext
-                        Return dsr
+                        Return sror
                     End If
                 End If
                 Dim TableCMD As List(Of String) = LeaveTypeModel.GetCreateSQLite(Me.UseMasterDatabase)
