@@ -68,7 +68,7 @@ Public Class LibraryItemProxy
                     If Not dt.Success Then
                         reply.Success = dt.Success
                         reply.ErrorContext = dt.ErrorContext
-                        Return dt
+                        Return reply
                     End If
                 End If
 
