@@ -70,7 +70,7 @@ Partial Public Class PaymentScheduleLineProxy
                     If Not LocalDatabaseRC.Success Then
                         rc.Success = False
                         rc.ErrorContext = LocalDatabaseRC.ErrorContext
-                        Return LocalDatabaseRC
+                        Return rc
                     End If
                 End If
                 'Get SQL Create Statements for the table by getting the SQL Server Model 
