@@ -75,7 +75,7 @@ Public Class PaymentScheduleProxy
                     If Not dropres.Success Then
                         res.Success = False
                         res.ErrorContext = dropres.ErrorContext
-                        Return dropres
+                        Return res
                     End If
                 End If
 
