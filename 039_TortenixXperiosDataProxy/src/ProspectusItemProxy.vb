@@ -46,7 +46,7 @@ Partial Public Class ProspectusItemProxy
 					If Not dropres.Success Then
 						retval.Success = False
 						retval.ErrorContext = dropres.ErrorContext 'NOTLOGGED
-						Return dropres
+						Return retval
 					End If
 				End If
 				' Built with the same master flag as TableName, so the statements match the
