@@ -73,7 +73,7 @@ Public Class ProspectusItemSubjectProxy
                     If Not DropRC.Success Then
                         rc.Success = False
                         rc.ErrorContext = DropRC.ErrorContext
-                        Return DropRC
+                        Return rc
                     End If
                 End If
                 ' The create statements come from the model with the same master flag, so the new
