@@ -72,7 +72,7 @@ Public Class ProspectusProxy
 					If Not rpyResp.Success Then
 						rpyCheck.Success = False
 						rpyCheck.ErrorContext = rpyResp.ErrorContext
-						Return rpyResp
+						Return rpyCheck
 					End If
 				End If
 
