@@ -71,7 +71,7 @@ Public Class PupilExamProxy : Inherits TortenixBaseProxy
 					If Not wRc.Success Then
 						rc.Success = False
 						rc.ErrorContext = wRc.ErrorContext
-						Return wRc
+						Return rc
 					End If
 
 				End If
