@@ -74,7 +74,7 @@ Public Class QueryProxy
                     If reply2.Success = False Then
                         result.Success = False
                         result.ErrorContext = reply2.ErrorContext
-                        Return reply2
+                        Return result
                     End If
                 End If
                 Dim SQLLines As List(Of String) = QueryModel.GetCreateSQLite(UseMasterDatabase)
