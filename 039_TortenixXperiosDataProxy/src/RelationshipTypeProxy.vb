@@ -62,7 +62,7 @@ Partial Public Class RelationshipTypeProxy
                     If Not delrc.Success Then
                         rc.Success = False
                         rc.ErrorContext = delrc.ErrorContext
-                        Return delrc
+                        Return rc
                     End If
                 End If
                 Dim SQL = Models.RelationshipTypeModel.GetCreateSQLite(Me.UseMasterDatabase)
