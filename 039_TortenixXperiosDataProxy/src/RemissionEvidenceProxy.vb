@@ -68,7 +68,7 @@ Public Class RemissionEvidenceProxy
             procedureReply.ErrorContext = droptable.ErrorContext
             ' Returning inside the Using blocks closes the connection, and the table is left as
             ' it was.
-            Return droptable
+            Return procedureReply
           End If
         End If
 
