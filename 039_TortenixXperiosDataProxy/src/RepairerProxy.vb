@@ -50,7 +50,7 @@ Public Function ValidateLocalTable() as ServerObjectReplyContext(of Boolean)
 				if DropResult.Success = False then
 					Reply.Success = False
 					Reply.ErrorContext = DropResult.ErrorContext
-					return DropResult
+					return Reply
 				End If
 			End If
 			Dim CrSQL as List(Of String) = RepairerModel.GetCreateSQLite(UseMasterDatabase)
