@@ -65,7 +65,7 @@ Public Class ReportCommentCategoryProxy : Inherits TortenixBaseProxy
                     If res.Success = False Then
                         reply.Success = False
                         reply.ErrorContext = res.ErrorContext
-                        Return res
+                        Return reply
                     End If
                 End If
                 ' The create script is a sequence of statements, run in the order returned.
