@@ -55,7 +55,7 @@ Public Class ReportCommentProxy
 					If DropSQLResult.Success = False Then
 						OkContext.Success = False
 						OkContext.ErrorContext = DropSQLResult.ErrorContext
-						Return DropSQLResult
+						Return OkContext
 					End If
 				End If
 
