@@ -65,7 +65,7 @@ Public Class ReportDisciplineCommentProxy
                 If sqlReply2 IsNot Nothing AndAlso Not sqlReply2.Success Then
                     rc.Success = False
                     rc.ErrorContext = sqlReply2.ErrorContext
-                    Return sqlReply2
+                    Return rc
                 End If
                 ' The create statements run in list order, so any statement that depends on the
                 ' table must follow the one that creates it.
