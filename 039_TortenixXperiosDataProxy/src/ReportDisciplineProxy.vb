@@ -79,7 +79,7 @@ Public Class ReportDisciplineProxy
                     If src.Success = False Then
                         rc.Success = False
                         rc.ErrorContext = src.ErrorContext
-                        Return src
+                        Return rc
                     End If
 
                 End If
