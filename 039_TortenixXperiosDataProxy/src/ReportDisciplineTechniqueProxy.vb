@@ -87,9 +87,9 @@ Partial Public Class ReportDisciplineTechniqueProxy
                     If dropResponse.Success = False Then
                         RC.Success = False
                         RC.ErrorContext = dropResponse.ErrorContext
-                        ' A failed drop returns its own reply, and the create statements are not
+                        ' A failed drop returns the prepared reply, and the create statements are not
                         ' run.
-                        Return dropResponse
+                        Return RC
                     End If
                 End If
 
