@@ -64,7 +64,7 @@ Public Class ReportPupilLevelProxy
                     If dropReply.Success = False Then
                         reply.Success = dropReply.Success
                         reply.ErrorContext = dropReply.ErrorContext
-                        Return dropReply
+                        Return reply
                     End If
                 End If
 
