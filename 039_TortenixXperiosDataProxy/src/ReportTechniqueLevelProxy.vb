@@ -63,7 +63,7 @@ Partial Public Class ReportTechniqueLevelProxy
                     If RResult.Success = False Then
                         reply.Success = False
                         reply.ErrorContext = RResult.ErrorContext
-                        Return RResult
+                        Return reply
                     End If
                 End If
                 CreateSQLs = ReportTechniqueLevelModel.GetCreateSQLite(UseMasterDatabase)
