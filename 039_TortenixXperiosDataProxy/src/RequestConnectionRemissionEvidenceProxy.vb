@@ -65,7 +65,7 @@ Public Class RequestConnectionRemissionEvidenceProxy
                     If DropReply.Success = False Then
                         ValidateLocalTable.Success = False
                         ValidateLocalTable.ErrorContext = DropReply.ErrorContext
-                        Return DropReply
+                        Return ValidateLocalTable
                     End If
                 End If
                 ' Runs each create statement in the order the model returns them.
