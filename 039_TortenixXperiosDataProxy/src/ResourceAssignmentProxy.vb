@@ -79,7 +79,7 @@ Public Class ResourceAssignmentProxy
                     If Not dres.Success Then
                         m.Success = False
                         m.ErrorContext = dres.ErrorContext
-                        Return CType(dres, ServerObjectReplyContext(Of Boolean))
+                        Return m
                     End If
                 End If
                 Dim Sql = ResourceAssignmentModel.GetCreateSQLite(UseMasterDatabase)
