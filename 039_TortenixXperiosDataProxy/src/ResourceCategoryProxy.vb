@@ -96,7 +96,6 @@ Public Class ResourceCategoryProxy
                         ValidateLocalTable.Success = False
                         ValidateLocalTable.ErrorContext = rNull.ErrorContext
                         ' A failed drop stops here, before any create statement runs.
-                        ValidateLocalTable = CType(rNull, ServerObjectReplyContext(Of Boolean))
                         Exit Function
                     End If
                 End If
