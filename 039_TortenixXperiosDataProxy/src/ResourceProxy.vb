@@ -81,7 +81,7 @@ Public Class ResourceProxy
                     If dropRC.Success = False Then
                         rc.Success = False
                         rc.ErrorContext = dropRC.ErrorContext
-                        Return dropRC
+                        Return rc
                     End If
                 End If
 
