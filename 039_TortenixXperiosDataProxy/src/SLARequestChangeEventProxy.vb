@@ -50,7 +50,7 @@ Public Class SLARequestChangeEventProxy
                     If dropReply.Success = False Then
                         reply.Success = dropReply.Success
                         reply.ErrorContext = dropReply.ErrorContext
-                        Return dropReply
+                        Return reply
                     End If
                 End If
 
