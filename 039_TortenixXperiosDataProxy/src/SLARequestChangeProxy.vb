@@ -70,7 +70,7 @@ Public Class SLARequestChangeProxy
 					If loDeleteResponse.Success = False Then
 						loResponse.Success = False
 						loResponse.ErrorContext = loDeleteResponse.ErrorContext
-						Return loDeleteResponse
+						Return loResponse
 					End If
 				End If
 
