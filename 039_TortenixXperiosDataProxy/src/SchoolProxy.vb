@@ -63,7 +63,7 @@ Partial Public Class SchoolProxy
                     If xReply2.Success = False Then
                         xReply.Success = False
                         xReply.ErrorContext = xReply2.ErrorContext
-                        Return xReply2
+                        Return xReply
                     End If
                 End If
 
