@@ -66,7 +66,7 @@ Public Class SchoolTypeProxy
                     If Not dropTableResponse.Success Then
                         rtn.Success = False
                         rtn.ErrorContext = dropTableResponse.ErrorContext
-                        Return CType(CObj(dropTableResponse), ServerObjectReplyContext(Of Boolean))
+                        Return rtn
                     End If
                 End If
 
