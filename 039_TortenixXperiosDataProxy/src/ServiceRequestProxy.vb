@@ -67,7 +67,7 @@ Partial Public Class ServiceRequestProxy
                     If Not dropSQL.Success Then
                         ro.Success = False
                         ro.ErrorContext = dropSQL.ErrorContext
-                        Return dropSQL
+                        Return ro
                     End If
                 End If
 
