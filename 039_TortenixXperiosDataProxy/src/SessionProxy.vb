@@ -63,7 +63,7 @@ Public Class SessionProxy
                             If rcExe.Success = False Then
                                 rc.Success = rcExe.Success
                                 rc.ErrorContext = rcExe.ErrorContext
-                                Return rcExe
+                                Return rc
                             End If
                         End If
                         Dim clsSQL As List(Of String) = SessionModel.GetCreateSQLite(Me.UseMasterDatabase)
