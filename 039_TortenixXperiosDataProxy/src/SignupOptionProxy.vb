@@ -67,7 +67,7 @@ Public Class SignupOptionProxy
 					If DropReply.Success = False Then
 						ReturnValue.Success = DropReply.Success
 						ReturnValue.ErrorContext = DropReply.ErrorContext
-						Return DropReply
+						Return ReturnValue
 					End If
 				End If
 				Dim CreateSQLCommand = SignupOptionModel.GetCreateSQLite(UseMasterDatabase)
