@@ -81,7 +81,7 @@ Public Class StudyItemProxy
                     If DeleteTableRet.Success = False Then
                         ret.Success = False
                         ret.ErrorContext = DeleteTableRet.ErrorContext
-                        Return DeleteTableRet
+                        Return ret
                     End If
                 End If
 
