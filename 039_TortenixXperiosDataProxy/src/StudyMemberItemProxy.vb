@@ -84,7 +84,7 @@ Partial Public Class StudyMemberItemProxy
                     If dropReply.Success = False Then
                         functionReturnValue.Success = False
                         functionReturnValue.ErrorContext = dropReply.ErrorContext
-                        Return dropReply
+                        Return functionReturnValue
                     End If
                 End If
 
