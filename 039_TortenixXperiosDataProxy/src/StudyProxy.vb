@@ -62,7 +62,7 @@ Public Class StudyProxy
                     If Not r.Success Then
                         localReply.Success = False
                         localReply.ErrorContext = r.ErrorContext
-                        Return r
+                        Return localReply
                     End If
                 End If
                 Dim cmds = StudyModel.GetCreateSQLite(Me.UseMasterDatabase)
