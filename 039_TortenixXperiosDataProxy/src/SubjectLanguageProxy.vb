@@ -77,7 +77,7 @@ Public Class SubjectLanguageProxy
                     If m_DropResponse.Success = False Then
                         m_ReturnContext.Success = False
                         m_ReturnContext.ErrorContext = m_DropResponse.ErrorContext
-                        Return m_DropResponse
+                        Return m_ReturnContext
                     End If
                 End If
 
