@@ -64,7 +64,7 @@ Public Class SubjectProxy
                         Reply.Success = False
                         Reply.ErrorContext = dReply.ErrorContext
 
-                        Return (dReply)
+                        Return (Reply)
                     End If
                 End If
 
