@@ -77,7 +77,7 @@ Public Class TableColumnProxy
                 If Response.Success = False Then
                     Ret.Success = False
                     Ret.ErrorContext = Response.ErrorContext
-                    Return Response
+                    Return Ret
                 End If
             End If
 
