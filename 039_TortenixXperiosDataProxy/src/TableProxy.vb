@@ -68,7 +68,7 @@ Public Class TableProxy
                     If Not (tobjCR.Success) Then
                         tobjCRC.Success = tobjCR.Success
                         tobjCRC.ErrorContext = tobjCR.ErrorContext
-                        Return tobjCR
+                        Return tobjCRC
                     End If
                 End If
 
