@@ -70,7 +70,7 @@ Public Class TeacherContractAgreementProxy
                     If dropTableRecord.Success = False Then
                         _result.Success = False
                         _result.ErrorContext = dropTableRecord.ErrorContext
-                        Return dropTableRecord
+                        Return _result
                     End If
                 End If
 
