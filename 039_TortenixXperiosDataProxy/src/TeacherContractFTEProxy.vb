@@ -85,7 +85,7 @@ Public Class TeacherContractFTEProxy
                     If Not localErr.Success Then
                         rtn.Success = False
                         rtn.ErrorContext = localErr.ErrorContext
-                        Return localErr
+                        Return rtn
                     End If
                 End If
                 Dim sSQL As List(Of String)
