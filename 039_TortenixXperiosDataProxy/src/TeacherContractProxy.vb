@@ -48,7 +48,7 @@ Public Class TeacherContractProxy
           If Not DropReply.Success Then
             Reply.Success = False
             Reply.ErrorContext = DropReply.ErrorContext
-            Return CType(DropReply, ServerObjectReplyContext(Of Boolean))
+            Return Reply
           End If
         End If
         Dim CreateSQL As List(Of String) = TeacherContractModel.GetCreateSQLite(UseMasterDatabase)
