@@ -77,7 +77,7 @@ Public Class TeacherPayScaleProxy
           If rcDropTable.Success = False Then
             rc.Success = rcDropTable.Success
             rc.ErrorContext = rcDropTable.ErrorContext
-            Return CType(rcDropTable, ServerObjectReplyContext(Of Boolean))
+            Return rc
           End If
         End If
         ' The create statements take the same master flag so they name the same table that was
