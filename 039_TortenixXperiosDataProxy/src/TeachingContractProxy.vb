@@ -68,7 +68,7 @@ Public Class TeachingContractProxy
                     If Not lrc.Success Then
                         sc.Success = False
                         sc.ErrorContext = lrc.ErrorContext
-                        Return lrc
+                        Return sc
                     End If
                 End If
 
