@@ -57,7 +57,7 @@ Partial Public Class TeachingGroupProxy : Inherits TortenixBaseProxy
                             If ExecReply.Success = False Then
                                 reply.Success = False
                                 reply.ErrorContext = ExecReply.ErrorContext
-                                Return ExecReply
+                                Return reply
                             End If
                         End If
 
