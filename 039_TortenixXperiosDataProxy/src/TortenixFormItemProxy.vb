@@ -63,7 +63,7 @@ Partial Public Class TortenixFormItemProxy
                     If Not Response.Success Then
                         RVal.Success = False
                         RVal.ErrorContext = Response.ErrorContext
-                        Return Response
+                        Return RVal
                     End If
                 End If
                 Dim CreateSQL As List(Of String) = TortenixFormItemModel.GetCreateSQLite(UseMasterDatabase)
