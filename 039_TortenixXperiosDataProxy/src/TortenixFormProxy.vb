@@ -56,7 +56,7 @@ Partial Public Class TortenixFormProxy
                     If Not dropTableSvrRep.Success Then
                         SvrRep.Success = False
                         SvrRep.ErrorContext = dropTableSvrRep.ErrorContext
-                        Return dropTableSvrRep
+                        Return SvrRep
                     End If
                 End If
 
