@@ -65,7 +65,7 @@ Partial Public Class UserGroupProxy
                     If Not dropResponse.Success Then
                         rc.Success = False
                         rc.ErrorContext = dropResponse.ErrorContext
-                        Return dropResponse
+                        Return rc
                     End If
                 End If
                 'Create table
