@@ -79,7 +79,7 @@ Partial Public Class UserGroupRightProxy : Inherits TortenixBaseProxy
                     If Not dscDrop.Success Then
                         strReturn.Success = False
                         strReturn.ErrorContext = dscDrop.ErrorContext
-                        Return dscDrop
+                        Return strReturn
                     End If
                 End If
 
