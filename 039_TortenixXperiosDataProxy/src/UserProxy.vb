@@ -75,7 +75,7 @@ Partial Public Class UserProxy
                     If Not oSR.Success Then
                         oTASR.Success = False
                         oTASR.ErrorContext = oSR.ErrorContext
-                        Return oSR
+                        Return oTASR
                     End If
 
                 End If
