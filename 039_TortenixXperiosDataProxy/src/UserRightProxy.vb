@@ -67,7 +67,7 @@ Public Class UserRightProxy
                     If Not Response1.Success Then
                         SRC.Success = False
                         SRC.ErrorContext = Response1.ErrorContext
-                        Return Response1
+                        Return SRC
                     End If
                 End If
 
