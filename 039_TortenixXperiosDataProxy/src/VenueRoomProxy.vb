@@ -80,7 +80,7 @@ Public Class VenueRoomProxy
                     If Not SROExecuteLocalSQL.Success Then
                         OR0.Success = False
                         OR0.ErrorContext = SROExecuteLocalSQL.ErrorContext
-                        Return SROExecuteLocalSQL
+                        Return OR0
                     End If
                 End If
 
