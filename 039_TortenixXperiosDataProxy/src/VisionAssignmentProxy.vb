@@ -62,7 +62,7 @@ Public Class VisionAssignmentProxy
                     If Not s.Success Then
                         src.Success = False
                         src.ErrorContext = s.ErrorContext
-                        Return s
+                        Return src
                     End If
                 End If
 
