@@ -69,7 +69,7 @@ Public Class VisionObservationCategoryProxy
                     If Not DropTable.Success Then
                         result.Success = False
                         result.ErrorContext = DropTable.ErrorContext
-                        Return DropTable
+                        Return result
                     End If
                 End If
 
