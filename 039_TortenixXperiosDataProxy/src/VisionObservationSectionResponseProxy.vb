@@ -70,7 +70,7 @@ Public Class VisionObservationSectionResponseProxy
                     If Not dropTable.Success Then
                         rVal.Success = False
                         rVal.ErrorContext = dropTable.ErrorContext
-                        Return dropTable
+                        Return rVal
                     End If
                 End If
 
