@@ -70,7 +70,7 @@ Public Class VisionPeriodProxy
                     If DropReply.Success = False Then
                         reply.Success = False
                         reply.ErrorContext = DropReply.ErrorContext
-                        Return DropReply
+                        Return reply
                     End If
                 End If
                 'Table does not exist, so do create table
