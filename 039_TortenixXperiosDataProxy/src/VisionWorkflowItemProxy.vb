@@ -56,7 +56,7 @@ Partial Public Class VisionWorkflowItemProxy
           If _dropReply.Success = False Then
             _returnValue.Success = False
             _returnValue.ErrorContext = _dropReply.ErrorContext
-            Return _dropReply
+            Return _returnValue
           End If
         End If
 
