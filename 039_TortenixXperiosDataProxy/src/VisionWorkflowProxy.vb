@@ -54,7 +54,7 @@ Public Class VisionWorkflowProxy
 					Dim edRR = LocalDatabase.ExecuteLocalSQL("Drop table " & localTableName & "", dc.Connection)
 					If edRR.Success = False Then
 						sor.Success = False : sor.ErrorContext = edRR.ErrorContext
-						Return edRR
+						Return sor
 					End If
 				End If
 				Dim sl = VisionWorkflowModel.GetCreateSQLite(Me.UseMasterDatabase)
