@@ -78,7 +78,7 @@ Public Class WardProxy
                     If Not DropReply.Success Then
                         Reply.Success = False
                         Reply.ErrorContext = DropReply.ErrorContext
-                        Return CType(DropReply, ServerObjectReplyContext(Of Boolean))
+                        Return Reply
                     End If
                 End If
 
