@@ -61,7 +61,7 @@ Partial Public Class WorkingTimeProxy
                     If Not dsr.Success Then
                         sr.Success = False
                         sr.ErrorContext = dsr.ErrorContext
-                        Return dsr
+                        Return sr
                     End If
                 End If
 
