@@ -24,8 +24,9 @@ Public Class ChartOptions3DArea
         If SetToDefault Then
             ' The resource name follows this class's namespace, so renaming the namespace changes
             ' which resource is looked up.
-            Dim ScatterChartTemplate As IO.Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".Default3DArea.xml")
-            m_ChartExample.LoadPreset(ScatterChartTemplate, True)
+            Using ScatterChartTemplate As IO.Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".Default3DArea.xml")
+                m_ChartExample.LoadPreset(ScatterChartTemplate, True)
+            End Using
 
             m_ChartExample.Axis.Y.Labels.Visible = True
             m_ChartExample.Axis.X.Labels.Visible = True
