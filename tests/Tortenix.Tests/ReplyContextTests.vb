@@ -13,7 +13,7 @@ Public Class ReplyContextTests
 
         Assert.False(Outer.Success)
         Assert.Equal("Timeout", Outer.ErrorContext.Message)
-        Assert.Equal("Read Pupils", Outer.ErrorContext.Title)
+        Assert.Equal("Open Pupil", Outer.ErrorContext.Title)
         Assert.False(Outer.ErrorContext.IsFatal)
     End Sub
 
