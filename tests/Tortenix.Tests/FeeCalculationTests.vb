@@ -127,6 +127,22 @@ Public Class FeeCalculationTests
     End Function
 
     ''' <summary>
+    ''' A new termly schedule: the delivery charge and its VAT stand once in the first payment.
+    ''' </summary>
+    <Fact>
+    Public Sub TermlyScheduleChargesDeliveryOnce()
+        Dim Calc As New CalculationInfoModel With {
+            .OfferInstallments = True, .InvoiceType = DLInvoiceModel.InvoiceTypeEnum.TermlyInvoice, .CalculationTermNo = 1,
+            .CalculationTermInfoList = New List(Of CalculationTermInfo) From {New CalculationTermInfo With {.FromDate = Date.Today.AddDays(60), .ToDate = Date.Today.AddDays(150)}},
+            .DeliveryAmt = 10D, .DeliveryVATValue = 2D}
+
+        Dim Reply = Calc.CalculateInstallments(112D, 0D, DataEnums.PaymentProviderEnum.None, False)
+
+        Assert.True(Reply.Success, Reply.ErrorContext?.Message)
+        Assert.Equal(112D, Assert.Single(Calc.TermlyInstallments).ScheduleAmount)
+    End Sub
+
+    ''' <summary>
     ''' The platform's UI calls (030's WPF PlatformHelper in the program): error messages are kept.
     ''' </summary>
     Private Class TestPlatform
