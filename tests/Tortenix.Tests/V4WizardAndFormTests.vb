@@ -224,4 +224,22 @@ Public Class V4WizardAndFormTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ChartWizard_3DDoughnutOptions_TurnConcentricOffForThePlainDoughnut()
+        Dim Example As New Infragistics.Win.UltraWinChart.UltraChart
+        Dim Chart As New Tortenix.Insight.Chart.AnalysisChart
+        Dim Options As New Tortenix.Insight.Chart.ChartOptions3DPieAndDoughnut
+        Try
+            Options.Initialize(Example, Chart, "3DConcentricDoughnut", True)
+            Assert.True(Example.DoughnutChart.Concentric)
+            ' Picking the plain 3D doughnut in the gallery after the concentric one.
+            Options.Initialize(Example, Chart, "3DDoughnut", True)
+            Assert.False(Example.DoughnutChart.Concentric)
+        Finally
+            Options.Dispose()
+            Chart.Dispose()
+            Example.Dispose()
+        End Try
+    End Sub
+
 End Class
