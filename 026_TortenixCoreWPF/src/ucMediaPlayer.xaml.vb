@@ -41,7 +41,6 @@ Public Class ucMediaPlayer
         AddHandler Me.Unloaded, Sub(s, ev) timer.Stop()
         AddHandler Me.Loaded, Sub(s, ev) timer.Start()
         Me.AddHandler(Thumb.DragStartedEvent, New DragStartedEventHandler(AddressOf Thumb_DragStarted), True)
-        Me.AddHandler(Thumb.DragCompletedEvent, New DragCompletedEventHandler(AddressOf Thumb_DragCompleted), True)
 
 
     End Sub
@@ -77,14 +76,11 @@ Public Class ucMediaPlayer
         If Me.TotalTime.TotalSeconds > 0 Then
             Me.TortenixMediaPlayer.Position = TimeSpan.FromSeconds(Me.MediaSliderPos)
         End If
+        m_IsDragging = False
     End Sub
 
     Private Sub Thumb_DragStarted(ByVal sender As Object, ByVal e As DragStartedEventArgs)
         m_IsDragging = True
-    End Sub
-
-    Private Sub Thumb_DragCompleted(ByVal sender As Object, ByVal e As DragCompletedEventArgs)
-        m_IsDragging = False
     End Sub
 
     Public Property TransformVal() As Double
