@@ -77,7 +77,12 @@ Public Class ActivityCategoryProxy
         Dim lsSQL = ActivityCategoryModel.GetCreateSQLite(UseMasterDatabase)
 
         For Each sql In lsSQL
-          LocalDatabase.ExecuteLocalSQL(sql, xDB.Connection)
+          Dim CreateRes = LocalDatabase.ExecuteLocalSQL(sql, xDB.Connection)
+          If Not CreateRes.Success Then
+            res.Success = False
+            res.ErrorContext = CreateRes.ErrorContext
+            Return res
+          End If
         Next
 
         ' False tells the caller that the table was created or recreated in this call, so any
@@ -198,7 +203,7 @@ Public Class ActivityCategoryProxy
                   xSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                   ' The model's previous sync date is kept, so a local edit does not look as if
                   ' it had already reached the server.
-                  xSQL.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                  xSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                 End If
 
                 Await xSQL.ExecuteNonQueryAsync
@@ -224,7 +229,7 @@ Public Class ActivityCategoryProxy
                   xSQLi.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
                   xSQLi.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                 Else
-                  xSQLi.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                  xSQLi.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                   xSQLi.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                 End If
 
@@ -234,7 +239,7 @@ Public Class ActivityCategoryProxy
                 res.Success = False
                 res.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 res.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(xSQLi)
-                Exit For
+                Return res
               End Try
 
             End If
@@ -245,6 +250,7 @@ Public Class ActivityCategoryProxy
           res.Success = False
           res.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
           res.ErrorContext.AdditionalInformation = "Connection String : " & xDB.Connection.ConnectionString
+          Return res
         End Try
 
         xTR.Commit()
