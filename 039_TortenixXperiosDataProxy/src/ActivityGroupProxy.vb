@@ -73,7 +73,12 @@ Public Class ActivityGroupProxy
                 ' Statements run in list order, so any index statements must come after the create
                 ' table.
                 For Each sql As String In createSQL
-                    LocalDatabase.ExecuteLocalSQL(sql, cn.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, cn.Connection)
+                    If Not createReply.Success Then
+                        reply.Success = False
+                        reply.ErrorContext = createReply.ErrorContext
+                        Return reply
+                    End If
                 Next
                 reply.ReplyObject = False
             End If
@@ -194,7 +199,7 @@ Public Class ActivityGroupProxy
                                                 cmUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             Else
                                                 cmUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                                cmUpdate.Parameters.AddWithValue("@LastSyncDateTime", activityGroupModel.LastSyncDateTime)
+                                                cmUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", activityGroupModel.LastSyncDateTime))
                                             End If
 
                                             Await cmUpdate.ExecuteNonQueryAsync()
@@ -218,7 +223,7 @@ Public Class ActivityGroupProxy
                                                 cmInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 cmInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             Else
-                                                cmInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                                cmInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                                 cmInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", activityGroupModel.LastSyncDateTime))
                                             End If
 
@@ -227,10 +232,10 @@ Public Class ActivityGroupProxy
                                             reply.Success = False
                                             reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod().ToString)
                                             reply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(cmInsert)
-                                            ' Exit For falls through to the Commit below, so rows
-                                            ' written before this insert are kept while the reply
-                                            ' reports failure.
-                                            Exit For
+                                            ' Returning here leaves the transaction uncommitted, so
+                                            ' disposing it rolls back any rows already written in this
+                                            ' batch.
+                                            Return reply
                                         End Try
                                     End If
                                 Next
@@ -238,6 +243,7 @@ Public Class ActivityGroupProxy
                                 reply.Success = False
                                 reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod().ToString)
                                 reply.ErrorContext.AdditionalInformation = "Connection String : " & cn.Connection.ConnectionString
+                                Return reply
                             End Try
                             sqlTran.Commit()
                         End Using
@@ -455,13 +461,13 @@ Public Class ActivityGroupProxy
     End Function
 
     Public Async Function GetActivityGroupModelListByFacultyAsync(ByVal Faculty As Guid) As Task(Of ServerModelListReplyContext(Of ActivityGroupModel))
-        Dim Filter As String = $"Faculty={Faculty}		"
+        Dim Filter As String = $"Faculty={Faculty}"
         Return Await GetModelListAsync(Of ActivityGroupModel)("ActivityGroup/GetActivityGroupModelListByFaculty", Filter).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetActivityGroupModelListByTeacherActivityTypeAsync(ByVal TeacherActivityType As Guid) As Task(Of ServerModelListReplyContext(Of ActivityGroupModel))
-        Dim Filter As String = $"TeacherActivityType={TeacherActivityType}		"
+        Dim Filter As String = $"TeacherActivityType={TeacherActivityType}"
         Return Await GetModelListAsync(Of ActivityGroupModel)("ActivityGroup/GetActivityGroupModelListByTeacherActivityType", Filter).ConfigureAwait(False)
 
     End Function
