@@ -23,7 +23,7 @@ Partial Public Class ActivityPlanProxy
         Dim commandText As String = LookupSQL()
         ' The {0} placeholder is filled with TeacherID by String.Format below, and Distinct lists
         ' each plan once however many diary rows match it.
-        commandText = commandText & " where tblActivityPlan.ActivityPlan in (Select Distinct ActivityPlan from tblActivityPlanYear inner join tblDiary on tblDiary.ActivityPlanYear=tblActivityPlanYear.ActivityPlanYear where Owner='{0}'and ContactCategory=32) and " & tableName & ".RecordDeleted=0 " & orderText
+        commandText = commandText & " where " & tableName & ".ActivityPlan in (Select Distinct ActivityPlan from tblActivityPlanYear inner join tblDiary on tblDiary.ActivityPlanYear=tblActivityPlanYear.ActivityPlanYear where Owner='{0}'and ContactCategory=32) and " & tableName & ".RecordDeleted=0 " & orderText
         Using lConnection As New DatabaseConnection
             Using lCMD As New SqliteCommand(String.Format(commandText, TeacherID), lConnection.Connection)
                 Try
