@@ -56,7 +56,12 @@ Partial Public Class ActivityPlanProxy
 				'create the table
 				Dim SQLList As List(Of String) = ActivityPlanModel.GetCreateSQLite(UseMasterDatabase)
 				For Each sql As String In SQLList
-					LocalDatabase.ExecuteLocalSQL(sql, dbconn.Connection)
+					Dim rCreate As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, dbconn.Connection)
+					If Not rCreate.Success Then
+						Reply.Success = False
+						Reply.ErrorContext = rCreate.ErrorContext
+						Return Reply
+					End If
 				Next
 				' False tells the caller the table was just created empty, so its cached rows must
 				' be loaded again. True means the existing table was already at ExpectedVer and
@@ -196,7 +201,7 @@ Partial Public Class ActivityPlanProxy
     ''' </summary>
     Public Async Function GetActivityPlanModelListBySchoolIDAsync(SchoolID As Guid, ActivityPlanDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ActivityPlanModel))
 
-        Dim ReqStr As String = $"SchoolID={SchoolID}&ActivityPlanDependantsMask={ActivityPlanDependantsMask}		"
+        Dim ReqStr As String = $"SchoolID={SchoolID}&ActivityPlanDependantsMask={ActivityPlanDependantsMask}"
 
         Return Await Me.GetModelListAsync(Of ActivityPlanModel)("ActivityPlan/GetActivityPlanModelListBySchoolID", ReqStr).ConfigureAwait(False)
 
