@@ -82,7 +82,12 @@ Inherits TortenixBaseProxy
                 Dim vSQL As List(Of String) = ActivityPlanYearModel.GetCreateSQLite(UseMasterDatabase)
 
                 For Each vText As String In vSQL
-                    LocalDatabase.ExecuteLocalSQL(vText, vDB.Connection)
+                    Dim vCreate As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(vText, vDB.Connection)
+                    If Not vCreate.Success Then
+                        vStart.Success = False
+                        vStart.ErrorContext = vCreate.ErrorContext
+                        Return vStart
+                    End If
                 Next
                 ' A False reply means the table has just been created empty, so any rows held
                 ' before are gone. The caller must then do a full re-sync. True means the table
@@ -487,7 +492,7 @@ Inherits TortenixBaseProxy
                                     vUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     vUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    vUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", vModel.LastSyncDateTime)
+                                    vUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{vModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
                                 Await vUpdateCommand.ExecuteNonQueryAsync
@@ -547,7 +552,7 @@ Inherits TortenixBaseProxy
                                     ' Unlike the update branch, this passes ModifiedDateTime as a
                                     ' DateTime rather than the formatted string. How it is stored
                                     ' is then left to the SQLite provider.
-                                    vInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    vInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     vInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{vModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
@@ -556,12 +561,11 @@ Inherits TortenixBaseProxy
                                 vResponse.Success = False
                                 vResponse.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod().ToString)
                                 vResponse.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(vInsertCommand)
-                                ' When an insert fails, the loop stops, but the commit below still
-                                ' runs. Rows written earlier in the same call are kept, and the
-                                ' reply reports failure. The check and update failures instead
-                                ' return from inside the Using block, so the transaction is
-                                ' disposed without a commit.
-                                Exit For
+                                ' When an insert fails, the method returns from inside the Using
+                                ' block, as the check and update failures do, so the transaction
+                                ' is disposed without a commit and rows written earlier in the
+                                ' same call are not kept.
+                                Return vResponse
                             End Try
 
                         End If
@@ -572,10 +576,9 @@ Inherits TortenixBaseProxy
                     vResponse.Success = False
                     vResponse.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod().ToString)
                     vResponse.ErrorContext.AdditionalInformation = "Connection String : " & vDB.Connection.ConnectionString
+                    Return vResponse
                 End Try
 
-                ' This commit runs even after the outer catch has recorded an error. Callers must
-                ' read vResponse.Success rather than assume that nothing was written.
                 vTrans.Commit()
 
             End Using
@@ -851,7 +854,8 @@ Inherits TortenixBaseProxy
         ' The query picks the plan year whose academic year number is the highest one not above
         ' AcademicYearNo. For example, if the plan has years numbered 3 and 5 and 4 is asked for,
         ' it returns the year at 3. Because of "limit 1", the read loop sees at most one row.
-        vSQL = "select ActivityPlanYear from tblActivityPlanYear inner join tblAcademicYear on tblAcademicYear.AcademicYear=tblActivityPlanYear.AcademicYear where ActivityPlan=@ActivityPlan and AcademicYearNo<=@AcademicYearNo order by AcademicYearNo desc limit 1"
+        Dim vTableName As String = If(UseMasterDatabase, "tblActivityPlanYearMaster", "tblActivityPlanYear")
+        vSQL = "select ActivityPlanYear from " & vTableName & " inner join tblAcademicYear on tblAcademicYear.AcademicYear=" & vTableName & ".AcademicYear where ActivityPlan=@ActivityPlan and " & vTableName & ".RecordDeleted = 0 and AcademicYearNo<=@AcademicYearNo order by AcademicYearNo desc limit 1"
 
 
         Using vDB As New DatabaseConnection
@@ -914,7 +918,7 @@ Inherits TortenixBaseProxy
 
     Public Async Function GetActivityPlanYearModelListByAcademicYearAsync(AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of ActivityPlanYearModel))
 
-        Dim vArg As String = String.Format("AcademicYear={0}		", AcademicYear)
+        Dim vArg As String = String.Format("AcademicYear={0}", AcademicYear)
 
         Dim vReply As ServerModelListReplyContext(Of ActivityPlanYearModel) = Await GetModelListAsync(Of ActivityPlanYearModel)("ActivityPlanYear/GetActivityPlanYearModelListByAcademicYear", vArg).ConfigureAwait(False)
 
@@ -924,7 +928,7 @@ Inherits TortenixBaseProxy
 
     Public Async Function GetActivityPlanYearModelListByActivityPlanAsync(ActivityPlan As Guid) As Task(Of ServerModelListReplyContext(Of ActivityPlanYearModel))
 
-        Dim vArg As String = String.Format("ActivityPlan={0}		", ActivityPlan)
+        Dim vArg As String = String.Format("ActivityPlan={0}", ActivityPlan)
 
         Dim vReply As ServerModelListReplyContext(Of ActivityPlanYearModel) = Await GetModelListAsync(Of ActivityPlanYearModel)("ActivityPlanYear/GetActivityPlanYearModelListByActivityPlan", vArg).ConfigureAwait(False)
 
@@ -934,7 +938,7 @@ Inherits TortenixBaseProxy
 
     Public Async Function GetActivityPlanYearModelListByActivityRateAsync(ActivityRate As Guid) As Task(Of ServerModelListReplyContext(Of ActivityPlanYearModel))
 
-        Dim vArg As String = String.Format("ActivityRate={0}		", ActivityRate)
+        Dim vArg As String = String.Format("ActivityRate={0}", ActivityRate)
 
         Dim vReply As ServerModelListReplyContext(Of ActivityPlanYearModel) = Await GetModelListAsync(Of ActivityPlanYearModel)("ActivityPlanYear/GetActivityPlanYearModelListByActivityRate", vArg).ConfigureAwait(False)
 
