@@ -262,7 +262,14 @@ Partial Public Class ActivityProxy
 				Dim SQLToCreateTable = Models.ActivityModel.GetCreateSQLite(UseMasterDatabase)
 
 				For Each SQL In SQLToCreateTable
-					LocalDatabase.ExecuteLocalSQL(SQL, ldc.Connection)
+					Dim srcCreate = LocalDatabase.ExecuteLocalSQL(SQL, ldc.Connection)
+					If srcCreate.Success = False Then
+						asr.Success = False
+						asr.ErrorContext = srcCreate.ErrorContext
+
+						Return asr
+
+					End If
 
 				Next
 				asr.ReplyObject = False
@@ -328,19 +335,19 @@ Partial Public Class ActivityProxy
 	End Function
 
 	Public Async Function GetActivityModelListByActivityGroupAsync(ByVal ActivityGroup As Guid) As Task(Of ServerModelListReplyContext(Of Models.ActivityModel))
-		Dim QueryString = String.Format("ActivityGroup={0}" & vbTab & vbTab, ActivityGroup)
+		Dim QueryString = String.Format("ActivityGroup={0}", ActivityGroup)
 		Return Await GetModelListAsync(Of Models.ActivityModel)("Activity/GetActivityModelListByActivityGroup", QueryString).ConfigureAwait(False)
 
 	End Function
 
 	Public Async Function GetActivityModelListByReportDisciplineAsync(ByVal ReportDiscipline As Guid) As Task(Of ServerModelListReplyContext(Of Models.ActivityModel))
-		Dim QueryString = String.Format("ReportDiscipline={0}" & vbTab & vbTab, ReportDiscipline)
+		Dim QueryString = String.Format("ReportDiscipline={0}", ReportDiscipline)
 		Return Await GetModelListAsync(Of Models.ActivityModel)("Activity/GetActivityModelListByReportDiscipline", QueryString).ConfigureAwait(False)
 
 	End Function
 
 	Public Async Function GetActivityModelListByResourceGroupAsync(ByVal ResourceGroup As Guid) As Task(Of ServerModelListReplyContext(Of Models.ActivityModel))
-		Dim QueryString = String.Format("ResourceGroup={0}" & vbTab & vbTab, ResourceGroup)
+		Dim QueryString = String.Format("ResourceGroup={0}", ResourceGroup)
 		Return Await GetModelListAsync(Of Models.ActivityModel)("Activity/GetActivityModelListByResourceGroup", QueryString).ConfigureAwait(False)
 
 	End Function
@@ -467,7 +474,7 @@ Partial Public Class ActivityProxy
 									cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 								Else
 									cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-									cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", ActivityModel.LastSyncDateTime)
+									cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ActivityModel.LastSyncDateTime))
 								End If
 								Await cmdUpdate.ExecuteNonQueryAsync()
 							Catch ex As Exception
@@ -490,7 +497,7 @@ Partial Public Class ActivityProxy
 									cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 									cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 								Else
-									cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+									cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 									cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ActivityModel.LastSyncDateTime))
 								End If
 								Await cmdInsert.ExecuteNonQueryAsync()
@@ -498,7 +505,7 @@ Partial Public Class ActivityProxy
 								src.Success = False
 								src.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod().ToString())
 								src.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
-								Exit For
+								Return src
 							End Try
 						End If
 					Next
@@ -506,6 +513,7 @@ Partial Public Class ActivityProxy
 					src.Success = False
 					src.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod().ToString())
 					src.ErrorContext.AdditionalInformation = "Connection String : " & ldc.Connection.ConnectionString
+					Return src
 				End Try
 
 				trans.Commit()
