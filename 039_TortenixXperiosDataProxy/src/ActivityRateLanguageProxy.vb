@@ -57,7 +57,12 @@ Public Class ActivityRateLanguageProxy
                 End If
                 Dim sql = ActivityRateLanguageModel.GetCreateSQLite(UseMasterDatabase)
                 For Each cSQL As String In sql
-                    LocalDatabase.ExecuteLocalSQL(cSQL, Connection.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(cSQL, Connection.Connection)
+                    If Not createReply.Success Then
+                        lR.Success = createReply.Success
+                        lR.ErrorContext = createReply.ErrorContext
+                        Return lR
+                    End If
                 Next
                 ' False tells the caller the table was just created and therefore holds no
                 ' rows yet. True means it was already present at the expected version.
@@ -181,7 +186,7 @@ Public Class ActivityRateLanguageProxy
                                                 updateCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                             Else
                                                 updateCMD.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                                updateCMD.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                                updateCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                             End If
                                             Await updateCMD.ExecuteNonQueryAsync()
                                         Catch ex As Exception
@@ -204,7 +209,7 @@ Public Class ActivityRateLanguageProxy
                                                 insertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 insertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                             Else
-                                                insertCMD.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                                insertCMD.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                                 insertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                             End If
                                             Await insertCMD.ExecuteNonQueryAsync()
@@ -212,7 +217,7 @@ Public Class ActivityRateLanguageProxy
                                             lR.Success = False
                                             lR.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod().ToString)
                                             lR.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCMD)
-                                            Exit For
+                                            Return lR
                                         End Try
                                     End If
                                 Next
@@ -220,6 +225,7 @@ Public Class ActivityRateLanguageProxy
                                 lR.Success = False
                                 lR.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod().ToString)
                                 lR.ErrorContext.AdditionalInformation = "Connection String : " & Connection.Connection.ConnectionString
+                                Return lR
                             End Try
                         End Using
                     End Using
@@ -418,13 +424,13 @@ Public Class ActivityRateLanguageProxy
     End Function
 
     Public Async Function GetActivityRateLanguageModelListByActivityRateAsync(ActivityRate As Guid) As Task(Of ServerModelListReplyContext(Of ActivityRateLanguageModel))
-        Dim urlParameters As String = $"ActivityRate={ActivityRate}" & vbTab & vbTab
+        Dim urlParameters As String = $"ActivityRate={ActivityRate}"
         Dim reply = Await GetModelListAsync(Of ActivityRateLanguageModel)("ActivityRateLanguage/GetActivityRateLanguageModelListByActivityRate", urlParameters).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetActivityRateLanguageModelListByLanguageAsync(Language As Guid) As Task(Of ServerModelListReplyContext(Of ActivityRateLanguageModel))
-        Dim urlParameters As String = $"Language={Language}" & vbTab & vbTab
+        Dim urlParameters As String = $"Language={Language}"
         Dim reply = Await GetModelListAsync(Of ActivityRateLanguageModel)("ActivityRateLanguage/GetActivityRateLanguageModelListByLanguage", urlParameters).ConfigureAwait(False)
         Return reply
     End Function
