@@ -83,6 +83,11 @@ Partial Public Class ActivityRateProxy
                 For Each myCommand In myCommands
                     ' Create the table if it does not exists
                     Dim createTableSQLite = LocalDatabase.ExecuteLocalSQL(myCommand, myDBConnection.Connection)
+                    If Not createTableSQLite.Success Then
+                        myReply.Success = False
+                        myReply.ErrorContext = createTableSQLite.ErrorContext
+                        Return myReply
+                    End If
                 Next
                 ' False tells the caller the table is new or rebuilt and empty. True, the initial
                 ' value, means the existing table at version 3 was kept with its rows.
@@ -258,7 +263,7 @@ Partial Public Class ActivityRateProxy
                                                 myUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             Else
                                                 myUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                                myUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", ActivityRateModel.LastSyncDateTime)
+                                                myUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ActivityRateModel.LastSyncDateTime))
                                             End If
 
                                             Await myUpdateCommand.ExecuteNonQueryAsync()
@@ -302,7 +307,7 @@ Partial Public Class ActivityRateProxy
                                                 myInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 myInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             Else
-                                                myInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                                myInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                                 myInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ActivityRateModel.LastSyncDateTime))
                                             End If
 
@@ -312,7 +317,7 @@ Partial Public Class ActivityRateProxy
                                             myReply.Success = False
                                             myReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                             myReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(myInsertCommand)
-                                            Exit For
+                                            Return myReply
                                         End Try
 
                                     End If
@@ -323,6 +328,7 @@ Partial Public Class ActivityRateProxy
                                 myReply.Success = False
                                 myReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 myReply.ErrorContext.AdditionalInformation = ("Connection String : " & mydb.Connection.ConnectionString)
+                                Return myReply
                             End Try
 
                             myTransaction.Commit()
