@@ -83,7 +83,12 @@ Partial Public Class ActivitySectionProxy : Inherits TortenixBaseProxy
                 'Now Create Database Model 
                 Dim s = ActivitySectionModel.GetCreateSQLite(UseMasterDatabase)
                 For Each su In s
-                    LocalDatabase.ExecuteLocalSQL(su, con.Connection)
+                    Dim cs = LocalDatabase.ExecuteLocalSQL(su, con.Connection)
+                    If Not cs.Success Then
+                        r.Success = False
+                        r.ErrorContext = cs.ErrorContext
+                        Return r
+                    End If
                 Next
 
                 r.ReplyObject = False
@@ -201,7 +206,7 @@ Partial Public Class ActivitySectionProxy : Inherits TortenixBaseProxy
                                     cmd_Update.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     cmd_Update.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    cmd_Update.Parameters.AddWithValue("@LastSyncDateTime", de.LastSyncDateTime)
+                                    cmd_Update.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", de.LastSyncDateTime))
                                 End If
 
                                 Await cmd_Update.ExecuteNonQueryAsync()
@@ -226,7 +231,7 @@ Partial Public Class ActivitySectionProxy : Inherits TortenixBaseProxy
                                     cmd_Insert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cmd_Insert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    cmd_Insert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    cmd_Insert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     cmd_Insert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", de.LastSyncDateTime))
                                 End If
 
@@ -235,7 +240,7 @@ Partial Public Class ActivitySectionProxy : Inherits TortenixBaseProxy
                                 r.Success = False
                                 r.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 r.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmd_Insert)
-                                Exit For
+                                Return r
                             End Try
 
                         End If
@@ -246,6 +251,7 @@ Partial Public Class ActivitySectionProxy : Inherits TortenixBaseProxy
                     r.Success = False
                     r.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     r.ErrorContext.AdditionalInformation = "Connection String : " & con.Connection.ConnectionString
+                    Return r
                 End Try
 
                 tran.Commit()
