@@ -54,7 +54,12 @@ Partial Public Class AdvertProxy
                 End If
                 Dim sql As List(Of String) = Tortenix.Xperios.Models.AdvertModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each sqlstr As String In sql
-                    LocalDatabase.ExecuteLocalSQL(sqlstr, cnn.Connection)
+                    Dim createResponse = LocalDatabase.ExecuteLocalSQL(sqlstr, cnn.Connection)
+                    If createResponse.Success = False Then
+                        Reply.Success = False
+                        Reply.ErrorContext = createResponse.ErrorContext
+                        Return Reply
+                    End If
                 Next
                 ' False reports that the table was created afresh during this call, so it holds no
                 ' rows. True means the existing table was kept as it was.
@@ -161,10 +166,10 @@ Partial Public Class AdvertProxy
                                 ' is stamped and the record's own LastSyncDateTime is kept.
                                 If RecordInSync Then
                                     updatecmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                                    updatecmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("yyyy-MM-dd HH:mm:ssfff", Date.Now))
+                                    updatecmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    updatecmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("yyyy-MM-dd HH:mm:ssfff", Date.Now))
-                                    updatecmd.Parameters.AddWithValue("@LastSyncDateTime", rec.LastSyncDateTime)
+                                    updatecmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
+                                    updatecmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", rec.LastSyncDateTime))
                                 End If
 
 
@@ -189,10 +194,10 @@ Partial Public Class AdvertProxy
                                 insertcmd.Parameters.AddWithValue("@Archive", rec.Archive)
                                 If RecordInSync Then
                                     insertcmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                                    insertcmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("yyyy-MM-dd HH:mm:ssfff", Date.Now))
+                                    insertcmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    insertcmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
-                                    insertcmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("yyyy-MM-dd HH:mm:ssfff", rec.LastSyncDateTime))
+                                    insertcmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
+                                    insertcmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", rec.LastSyncDateTime))
                                 End If
 
                                 Await insertcmd.ExecuteNonQueryAsync
@@ -200,9 +205,7 @@ Partial Public Class AdvertProxy
                                 reply.Success = False
                                 reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 reply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(insertcmd)
-                                ' Exit For leaves the loop but still reaches the Commit below, so
-                                ' the rows written before this failure are kept.
-                                Exit For
+                                Return reply
                             End Try
 
                         End If
@@ -212,9 +215,8 @@ Partial Public Class AdvertProxy
                     reply.Success = False
                     reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     reply.ErrorContext.AdditionalInformation = "Connection String : " & cnn.Connection.ConnectionString
+                    Return reply
                 End Try
-                ' Commit runs after the outer Catch as well, so whatever succeeded before that
-                ' exception is saved.
                 trans.Commit()
             End Using
         End Using
