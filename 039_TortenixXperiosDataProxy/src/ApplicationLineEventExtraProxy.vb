@@ -43,7 +43,7 @@ Public Class ApplicationLineEventExtraProxy
     End Function
 
     Public Async Function GetApplicationLineEventExtraModelListByEventExtraAsync(EventExtra As Guid) As Task(Of ServerModelListReplyContext(Of ApplicationLineEventExtraModel))
-        Dim querystr = $"EventExtra={EventExtra}		"
+        Dim querystr = $"EventExtra={EventExtra}"
         Dim mr = Await Me.GetModelListAsync(Of ApplicationLineEventExtraModel)("ApplicationLineEventExtra/GetApplicationLineEventExtraModelListByEventExtra", querystr).ConfigureAwait(False)
         Return mr
     End Function
