@@ -68,7 +68,12 @@ Public Class AreaProxy
 				'Create latest Table Version 
 				Dim vCreateSQL = AreaModel.GetCreateSQLite(UseMasterDatabase)
 				For Each nSQL In vCreateSQL
-					LocalDatabase.ExecuteLocalSQL(nSQL, vConnection.Connection)
+					Dim vCreateReply = LocalDatabase.ExecuteLocalSQL(nSQL, vConnection.Connection)
+					If vCreateReply.Success = False Then
+						vReply.Success = False
+						vReply.ErrorContext = vCreateReply.ErrorContext
+						Return vReply
+					End If
 				Next
 
 				' False tells the caller the table was just created and holds no data; True means
@@ -158,7 +163,7 @@ Public Class AreaProxy
 									vUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Now()))
 								Else
 									vUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Now()))
-									vUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", nModel.LastSyncDateTime)
+									vUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", nModel.LastSyncDateTime))
 								End If
 								Await vUpdateCommand.ExecuteNonQueryAsync
 							Catch ex As Exception
@@ -178,7 +183,7 @@ Public Class AreaProxy
 									vInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
 									vInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Now()))
 								Else
-									vInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Now())
+									vInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Now()))
 									vInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", nModel.LastSyncDateTime))
 								End If
 								Await vInsertCommand.ExecuteNonQueryAsync
@@ -186,18 +191,16 @@ Public Class AreaProxy
 								vReply.Success = False
 								vReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
 								vReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(vInsertCommand)
-								' Unlike a failed update, a failed insert only leaves the loop,
-								' and the commit below still keeps the rows written before it.
-								Exit For
+								Return vReply
 							End Try
 						End If
 					Next
 
 				Catch ex As Exception
-					' Errors caught here still fall through to the commit below.
 					vReply.Success = False
 					vReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
 					vReply.ErrorContext.AdditionalInformation = "Connection String : " & vConnection.Connection.ConnectionString
+					Return vReply
 				End Try
 				vTrans.Commit()
 			End Using
