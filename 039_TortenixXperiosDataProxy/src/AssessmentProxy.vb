@@ -69,7 +69,12 @@ Public Class AssessmentProxy
                 ' insert and update SQL in this class.
                 Dim cs As List(Of String) = AssessmentModel.GetCreateSQLite(UseMasterDatabase)
                 For Each s In cs
-                    LocalDatabase.ExecuteLocalSQL(s, DBC.Connection)
+                    Dim createResponse As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(s, DBC.Connection)
+                    If Not createResponse.Success Then
+                        r.Success = createResponse.Success
+                        r.ErrorContext = createResponse.ErrorContext
+                        Return r
+                    End If
                 Next
                 ' False tells the caller the table was just created and holds no rows.
                 r.ReplyObject = False
@@ -173,7 +178,7 @@ Public Class AssessmentProxy
                                     cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", AssessmentModel.LastSyncDateTime)
+                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{AssessmentModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await cmdUpdate.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -196,7 +201,7 @@ Public Class AssessmentProxy
                                     cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{AssessmentModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await cmdInsert.ExecuteNonQueryAsync
@@ -204,7 +209,7 @@ Public Class AssessmentProxy
                                 Response.Success = False
                                 Response.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 Response.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
-                                Exit For
+                                Return Response
                             End Try
                         End If
                     Next
@@ -212,6 +217,7 @@ Public Class AssessmentProxy
                     Response.Success = False
                     Response.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     Response.ErrorContext.AdditionalInformation = "Connection String : " & DBC.Connection.ConnectionString
+                    Return Response
                 End Try
                 Tran.Commit()
             End Using
