@@ -241,11 +241,9 @@ Partial Public Class AuditionApplicantProxy
                                     SqliteCMD_Update.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     SqliteCMD_Update.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    ' Here the model's LastSyncDateTime is bound as it is. The
-                                    ' insert branch formats the same value with the millisecond
-                                    ' pattern first, so the two branches do not store it the same
-                                    ' way.
-                                    SqliteCMD_Update.Parameters.AddWithValue("@LastSyncDateTime", sModel.LastSyncDateTime)
+                                    ' The model's LastSyncDateTime is formatted with the
+                                    ' millisecond pattern, the same way as in the insert branch.
+                                    SqliteCMD_Update.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", sModel.LastSyncDateTime))
                                 End If
                                 Await SqliteCMD_Update.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -298,10 +296,9 @@ Partial Public Class AuditionApplicantProxy
                                     SqliteCMD_Insert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     SqliteCMD_Insert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    ' This binds the DateTime value itself rather than the
-                                    ' formatted string the update branch uses. The stored text
-                                    ' therefore comes from the provider's own DateTime conversion.
-                                    SqliteCMD_Insert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    ' ModifiedDateTime is formatted with the millisecond pattern,
+                                    ' the same way as in the update branch.
+                                    SqliteCMD_Insert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     SqliteCMD_Insert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", sModel.LastSyncDateTime))
                                 End If
                                 Await SqliteCMD_Insert.ExecuteNonQueryAsync
@@ -309,25 +306,24 @@ Partial Public Class AuditionApplicantProxy
                                 ReturnValue.Success = False
                                 ReturnValue.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 ReturnValue.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SqliteCMD_Insert)
-                                ' Unlike a failed check or update, a failed insert only leaves the
-                                ' loop and falls through to Commit. Rows written earlier in this
-                                ' call are kept, and the remaining models are never processed.
-                                Exit For
+                                ' As with a failed check or update, this return skips Commit, and
+                                ' the whole batch written so far is rolled back.
+                                Return ReturnValue
                             End Try
                         End If
 
                     Next
                 Catch ex As Exception
-                    ' This catch also falls through to Commit. It records the connection string
+                    ' This catch also returns before Commit. It records the connection string
                     ' rather than a command, because the failing command is not known at this
                     ' level.
                     ReturnValue.Success = False
                     ReturnValue.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     ReturnValue.ErrorContext.AdditionalInformation = "Connection String : " & dbConn.Connection.ConnectionString
+                    Return ReturnValue
                 End Try
 
-                ' Commit is reached after a full pass, after an insert failure, or after the outer
-                ' catch. In the last two cases it keeps whatever was written before the error.
+                ' Commit is reached only after a full pass.
                 dbTransaction.Commit()
 
             End Using
