@@ -60,7 +60,12 @@ Partial Public Class AuditionApplicantProxy
 				End If
 				Dim c = AuditionApplicantModel.GetCreateSQLite(Me.UseMasterDatabase)
 				For Each sql In c
-					LocalDatabase.ExecuteLocalSQL(sql, dbl.Connection)
+					Dim cec = LocalDatabase.ExecuteLocalSQL(sql, dbl.Connection)
+					If cec.Success = False Then
+						ro.Success = False
+						ro.ErrorContext = cec.ErrorContext
+						Return ro
+					End If
 				Next
 				' False tells the caller the table was just created empty and must be filled
 				' again. True means the existing table was kept as it is.
@@ -179,12 +184,12 @@ Partial Public Class AuditionApplicantProxy
 	End Function
 
 	Public Async Function GetAuditionApplicantModelListByBursary2Async(Bursary2 As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
-		Dim urlQuery As String = $"Bursary2={Bursary2}&AuditionApplicantDependantsMask={AuditionApplicantDependantsMask}		"
+		Dim urlQuery As String = $"Bursary2={Bursary2}&AuditionApplicantDependantsMask={AuditionApplicantDependantsMask}"
 		Return Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByBursary2", urlQuery).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetAuditionApplicantModelListByDebtorAsync(Debtor As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
-		Dim urlQuery As String = $"Debtor={Debtor}&AuditionApplicantDependantsMask={AuditionApplicantDependantsMask}		"
+		Dim urlQuery As String = $"Debtor={Debtor}&AuditionApplicantDependantsMask={AuditionApplicantDependantsMask}"
 		Return Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByDebtor", urlQuery).ConfigureAwait(False)
 	End Function
 
