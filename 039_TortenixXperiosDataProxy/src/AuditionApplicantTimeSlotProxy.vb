@@ -82,7 +82,12 @@ Public Class AuditionApplicantTimeSlotProxy
                 End If
                 Dim createSQLs = AuditionApplicantTimeSlotModel.GetCreateSQLite(UseMasterDatabase)
                 For Each createSQL In createSQLs
-                    LocalDatabase.ExecuteLocalSQL(createSQL, conn.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(createSQL, conn.Connection)
+                    If Not createReply.Success Then
+                        objReply.Success = False
+                        objReply.ErrorContext = createReply.ErrorContext
+                        Return objReply
+                    End If
                 Next
                 ' A False reply tells the caller the cache is now empty and has to be filled again
                 ' from the server. True means the existing table was kept.
@@ -201,7 +206,7 @@ Public Class AuditionApplicantTimeSlotProxy
                                     updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
                                 Await updateCmd.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -220,7 +225,7 @@ Public Class AuditionApplicantTimeSlotProxy
                                     insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
                                 Await insertCmd.ExecuteNonQueryAsync()
@@ -228,7 +233,7 @@ Public Class AuditionApplicantTimeSlotProxy
                                 objReply.Success = False
                                 objReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
                                 objReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCmd)
-                                Exit For
+                                Return objReply
                             End Try
                         End If
                     Next
@@ -238,6 +243,7 @@ Public Class AuditionApplicantTimeSlotProxy
                     ' Errors not caught by the inner handlers are reported with the connection
                     ' string to help locate which cache file was in use.
                     objReply.ErrorContext.AdditionalInformation = "Connection String : " & conn.Connection.ConnectionString
+                    Return objReply
                 End Try
                 trans.Commit()
             End Using
@@ -417,12 +423,12 @@ Public Class AuditionApplicantTimeSlotProxy
     End Function
 
     Public Async Function GetAuditionApplicantTimeSlotModelListByAuditionApplicantAsync(ByVal AuditionApplicant As Guid) As Task(Of ServerModelListReplyContext(Of AuditionApplicantTimeSlotModel))
-        Dim parameters As String = String.Format("AuditionApplicant={0}" & vbTab & vbTab, AuditionApplicant)
+        Dim parameters As String = String.Format("AuditionApplicant={0}", AuditionApplicant)
         Return Await GetModelListAsync(Of AuditionApplicantTimeSlotModel)("AuditionApplicantTimeSlot/GetAuditionApplicantTimeSlotModelListByAuditionApplicant", parameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetAuditionApplicantTimeSlotModelListByAuditionTimeSlotAsync(ByVal AuditionTimeSlot As Guid) As Task(Of ServerModelListReplyContext(Of AuditionApplicantTimeSlotModel))
-        Dim parameters As String = String.Format("AuditionTimeSlot={0}" & vbTab & vbTab, AuditionTimeSlot)
+        Dim parameters As String = String.Format("AuditionTimeSlot={0}", AuditionTimeSlot)
         Return Await GetModelListAsync(Of AuditionApplicantTimeSlotModel)("AuditionApplicantTimeSlot/GetAuditionApplicantTimeSlotModelListByAuditionTimeSlot", parameters).ConfigureAwait(False)
     End Function
 
