@@ -83,7 +83,12 @@ Public Class AuditionEvidenceProxy
                 ' GetCreateSQLite can return several statements. They run in order on the same
                 ' connection.
                 For Each sql In createSQL
-                    LocalDatabase.ExecuteLocalSQL(sql, conn.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(sql, conn.Connection)
+                    If createReply.Success = False Then
+                        rvalue.Success = False
+                        rvalue.ErrorContext = createReply.ErrorContext
+                        Return rvalue
+                    End If
                 Next
 
                 ' False tells the caller the table was just created or recreated and is empty.
@@ -204,7 +209,7 @@ Public Class AuditionEvidenceProxy
                                     sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     sqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", AuditionEvidenceModel.LastSyncDateTime)
+                                    sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{AuditionEvidenceModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await sqlUpdate.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -228,7 +233,7 @@ Public Class AuditionEvidenceProxy
                                     sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
                                     sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{AuditionEvidenceModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
@@ -237,7 +242,7 @@ Public Class AuditionEvidenceProxy
                                 rvalue.Success = False
                                 rvalue.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
                                 rvalue.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlInsert)
-                                Exit For
+                                Return rvalue
                             End Try
                         End If
                     Next
@@ -245,6 +250,7 @@ Public Class AuditionEvidenceProxy
                     rvalue.Success = False
                     rvalue.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
                     rvalue.ErrorContext.AdditionalInformation = $"Connection String : {conn.Connection.ConnectionString}"
+                    Return rvalue
                 End Try
 
                 sqc.Commit()
@@ -487,7 +493,7 @@ Public Class AuditionEvidenceProxy
         Dim predicate As String
         Dim rvalue As ServerModelListReplyContext(Of AuditionEvidenceModel)
 
-        predicate = $"AuditionApplicant={AuditionApplicant}{vbTab}{vbTab}"
+        predicate = $"AuditionApplicant={AuditionApplicant}"
         rvalue = Await GetModelListAsync(Of AuditionEvidenceModel)("AuditionEvidence/GetAuditionEvidenceModelListByAuditionApplicant", predicate).ConfigureAwait(False)
 
         Return rvalue
