@@ -101,6 +101,11 @@ Public Class AuditionExamBoardProxy
 
                 For Each sql In CreateScript
                     Dim CreateReply = LocalDatabase.ExecuteLocalSQL(sql, db.Connection)
+                    If Not CreateReply.Success Then
+                        rc.Success = False
+                        rc.ErrorContext = CreateReply.ErrorContext
+                        Return rc
+                    End If
                 Next
 
                 ' False tells the caller the table was just created and is empty.
@@ -231,7 +236,7 @@ Public Class AuditionExamBoardProxy
                                     cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", _AuditionExamBoard.LastSyncDateTime)
+                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", _AuditionExamBoard.LastSyncDateTime))
                                 End If
 
                                 Await cmdUpdate.ExecuteNonQueryAsync
@@ -256,7 +261,7 @@ Public Class AuditionExamBoardProxy
                                     cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", _AuditionExamBoard.LastSyncDateTime))
                                 End If
 
@@ -265,10 +270,9 @@ Public Class AuditionExamBoardProxy
                                 rc.Success = False
                                 rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 rc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
-                                ' An insert failure leaves the loop instead of returning. The
-                                ' Commit below therefore keeps rows written before it, while rc
-                                ' still reports the failure.
-                                Exit For
+                                ' As with the update, returning here discards earlier writes in
+                                ' this call.
+                                Return rc
                             End Try
 
                         End If
@@ -279,9 +283,8 @@ Public Class AuditionExamBoardProxy
                     ' Errors outside the per-command handlers record the connection string rather
                     ' than a command.
                     rc.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
+                    Return rc
                 End Try
-                ' Commit is reached after a failed insert or an outer error too, so the result
-                ' must be judged by rc.Success, not by whether rows changed.
                 tn.Commit()
             End Using
         End Using
@@ -548,7 +551,7 @@ Public Class AuditionExamBoardProxy
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Async Function GetAuditionExamBoardModelListByAuditionAsync(Audition As Guid) As Task(Of ServerModelListReplyContext(Of AuditionExamBoardModel))
-        Dim QueryParams As String = $"Audition={Audition}" & vbTab & vbTab
+        Dim QueryParams As String = $"Audition={Audition}"
         Dim rc = Await GetModelListAsync(Of AuditionExamBoardModel)("AuditionExamBoard/GetAuditionExamBoardModelListByAudition", QueryParams).ConfigureAwait(False)
         Return rc
     End Function
@@ -560,7 +563,7 @@ Public Class AuditionExamBoardProxy
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Async Function GetAuditionExamBoardModelListByExamBoardAsync(ExamBoard As Guid) As Task(Of ServerModelListReplyContext(Of AuditionExamBoardModel))
-        Dim QueryParams As String = $"ExamBoard={ExamBoard}" & vbTab & vbTab
+        Dim QueryParams As String = $"ExamBoard={ExamBoard}"
         Dim rc = Await GetModelListAsync(Of AuditionExamBoardModel)("AuditionExamBoard/GetAuditionExamBoardModelListByExamBoard", QueryParams).ConfigureAwait(False)
         Return rc
     End Function
