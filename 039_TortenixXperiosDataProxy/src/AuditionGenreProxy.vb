@@ -61,7 +61,12 @@ Public Class AuditionGenreProxy
                 End If
                 Dim sql As List(Of String) = AuditionGenreModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each s As String In sql
-                    LocalDatabase.ExecuteLocalSQL(s, db.Connection)
+                    Dim rplCreate = LocalDatabase.ExecuteLocalSQL(s, db.Connection)
+                    If Not rplCreate.Success Then
+                        rpl.Success = False
+                        rpl.ErrorContext = rplCreate.ErrorContext
+                        Return rpl
+                    End If
                 Next
                 rpl.ReplyObject = False 'Table didn't exist, though it has been created.
             End If
@@ -159,7 +164,7 @@ Public Class AuditionGenreProxy
                                     updateCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     updateCMD.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    updateCMD.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                    updateCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await updateCMD.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -178,7 +183,7 @@ Public Class AuditionGenreProxy
                                     insertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    insertCMD.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    insertCMD.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     insertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await insertCMD.ExecuteNonQueryAsync
@@ -186,10 +191,7 @@ Public Class AuditionGenreProxy
                                 rpl.Success = False
                                 rpl.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 rpl.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCMD)
-                                ' Unlike a failed lookup or update, a failed insert only
-                                ' leaves the loop. Commit below still runs, so rows written
-                                ' earlier in this batch are kept.
-                                Exit For
+                                Return rpl
                             End Try
                         End If
                     Next
@@ -197,10 +199,8 @@ Public Class AuditionGenreProxy
                     rpl.Success = False
                     rpl.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     rpl.ErrorContext.AdditionalInformation = "Connection String : " & cn.Connection.ConnectionString
+                    Return rpl
                 End Try
-                ' Commit runs even when an error was recorded in rpl by the outer Catch or by
-                ' the insert branch. Callers must check rpl.Success rather than assume nothing
-                ' was written.
                 trn.Commit()
             End Using
         End Using
@@ -390,12 +390,12 @@ Public Class AuditionGenreProxy
         Return rpl
     End Function
     Public Async Function GetAuditionGenreModelListByAuditionAsync(Audition As Guid) As Task(Of ServerModelListReplyContext(Of AuditionGenreModel))
-        Dim rqstJSON As String = $"Audition={Audition}		"
+        Dim rqstJSON As String = $"Audition={Audition}"
         Dim rpl As ServerModelListReplyContext(Of AuditionGenreModel) = Await Me.GetModelListAsync(Of AuditionGenreModel)("AuditionGenre/GetAuditionGenreModelListByAudition", rqstJSON).ConfigureAwait(False)
         Return rpl
     End Function
     Public Async Function GetAuditionGenreModelListByGenreAsync(Genre As Guid) As Task(Of ServerModelListReplyContext(Of AuditionGenreModel))
-        Dim rqstJSON As String = $"Genre={Genre}		"
+        Dim rqstJSON As String = $"Genre={Genre}"
         Dim rpl As ServerModelListReplyContext(Of AuditionGenreModel) = Await Me.GetModelListAsync(Of AuditionGenreModel)("AuditionGenre/GetAuditionGenreModelListByGenre", rqstJSON).ConfigureAwait(False)
         Return rpl
     End Function
