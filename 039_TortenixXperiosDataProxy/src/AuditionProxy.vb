@@ -83,7 +83,12 @@ Partial Public Class AuditionProxy
                 End If
                 'Now, the table will not exist (either it didn't exist in the first place or it was dropped).  Therefore we need to create it.
                 For Each SQL As String In AuditionModel.GetCreateSQLite(UseMasterDatabase)
-                    LocalDatabase.ExecuteLocalSQL(SQL, conn.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQL, conn.Connection)
+                    If Not CreateReply.Success Then
+                        Result.Success = False
+                        Result.ErrorContext = CreateReply.ErrorContext
+                        Return Result
+                    End If
                 Next
                 ' False tells the caller the table was just created and holds no rows. True
                 ' means the existing table was kept as it was.
@@ -162,7 +167,7 @@ Partial Public Class AuditionProxy
 #Region "Get Audition Model List By AdditionalInformationForm"
     Public Async Function GetAuditionModelListByAdditionalInformationFormAsync(AdditionalInformationForm As Guid, AuditionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionModel))
         'Parameters
-        Dim Params As String = $"AdditionalInformationForm={AdditionalInformationForm}&AuditionDependantsMask={AuditionDependantsMask}		"
+        Dim Params As String = $"AdditionalInformationForm={AdditionalInformationForm}&AuditionDependantsMask={AuditionDependantsMask}"
 
         'Return
         Return Await GetModelListAsync(Of AuditionModel)("Audition/GetAuditionModelListByAdditionalInformationForm", Params).ConfigureAwait(False)
@@ -172,7 +177,7 @@ Partial Public Class AuditionProxy
 #Region "Get Audition Model List By AuditionResultForm"
     Public Async Function GetAuditionModelListByAuditionResultFormAsync(AuditionResultForm As Guid, AuditionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionModel))
         'Parameters
-        Dim Params As String = $"AuditionResultForm={AuditionResultForm}&AuditionDependantsMask={AuditionDependantsMask}		"
+        Dim Params As String = $"AuditionResultForm={AuditionResultForm}&AuditionDependantsMask={AuditionDependantsMask}"
 
         'Return
         Return Await GetModelListAsync(Of AuditionModel)("Audition/GetAuditionModelListByAuditionResultForm", Params).ConfigureAwait(False)
@@ -182,7 +187,7 @@ Partial Public Class AuditionProxy
 #Region "Get Audition Model List By ServiceType"
     Public Async Function GetAuditionModelListByServiceTypeAsync(ServiceType As Guid, AuditionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionModel))
         'Parameters
-        Dim Params As String = $"ServiceType={ServiceType}&AuditionDependantsMask={AuditionDependantsMask}		"
+        Dim Params As String = $"ServiceType={ServiceType}&AuditionDependantsMask={AuditionDependantsMask}"
 
         'Return
         Return Await GetModelListAsync(Of AuditionModel)("Audition/GetAuditionModelListByServiceType", Params).ConfigureAwait(False)
@@ -192,7 +197,7 @@ Partial Public Class AuditionProxy
 #Region "Get Audition Model List By VATCode"
     Public Async Function GetAuditionModelListByVATCodeAsync(VATCode As Guid, AuditionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionModel))
         'Parameters
-        Dim Params As String = $"VATCode={VATCode}&AuditionDependantsMask={AuditionDependantsMask}		"
+        Dim Params As String = $"VATCode={VATCode}&AuditionDependantsMask={AuditionDependantsMask}"
 
         'Return
         Return Await GetModelListAsync(Of AuditionModel)("Audition/GetAuditionModelListByVATCode", Params).ConfigureAwait(False)
@@ -202,7 +207,7 @@ Partial Public Class AuditionProxy
 #Region "Get Audition Model List By AuditionCode"
     Public Async Function GetAuditionModelListByAuditionCodeAsync(AuditionCode As String, AuditionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionModel))
         'Parameters
-        Dim Params As String = $"AuditionCode={AuditionCode}&AuditionDependantsMask={AuditionDependantsMask}"
+        Dim Params As String = $"AuditionCode={Uri.EscapeDataString(If(AuditionCode, ""))}&AuditionDependantsMask={AuditionDependantsMask}"
 
         'Return
         Return Await GetModelListAsync(Of AuditionModel)("Audition/GetAuditionModelListByAuditionCode", Params).ConfigureAwait(False)
@@ -372,7 +377,7 @@ Partial Public Class AuditionProxy
                                     UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", AuditionModel.LastSyncDateTime)
+                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{AuditionModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await UpdateCommand.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -419,7 +424,7 @@ Partial Public Class AuditionProxy
                                     InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{AuditionModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await InsertCommand.ExecuteNonQueryAsync()
@@ -427,7 +432,7 @@ Partial Public Class AuditionProxy
                                 Result.Success = False
                                 Result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 Result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCommand)
-                                Exit For
+                                Return Result
                             End Try
                         End If
                     Next
@@ -435,6 +440,7 @@ Partial Public Class AuditionProxy
                     Result.Success = False
                     Result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     Result.ErrorContext.AdditionalInformation = "Connection String : " & Conn.Connection.ConnectionString
+                    Return Result
                 End Try
                 Transaction.Commit()
             End Using
@@ -711,7 +717,11 @@ Partial Public Class AuditionProxy
             ' and adds one to the highest. For example, codes "1000123-A" and "1000050-B" give
             ' 1000124. Only codes containing a hyphen are counted. If there are none, ifnull
             ' supplies 1000000, so the first number issued is 1000001.
-            Using getCurrentMaxNoCommand = New SqliteCommand("select ifnull(max(Cast(substr(AuditionCode,1,instr(AuditionCode,'-')-1) as decimal)),1000000)+1 from tblAudition where AuditionCode like '%-%'", Conn.Connection)
+            Dim TN = "tblAudition"
+            If UseMasterDatabase = True Then
+                TN = TN & "Master"
+            End If
+            Using getCurrentMaxNoCommand = New SqliteCommand("select ifnull(max(Cast(substr(AuditionCode,1,instr(AuditionCode,'-')-1) as decimal)),1000000)+1 from " & TN & " where AuditionCode like '%-%'", Conn.Connection)
                 'Execute reader.
                 Try
                     getCurrentMaxNoCommand.CommandType = CommandType.Text
@@ -764,7 +774,7 @@ Partial Public Class AuditionProxy
 #Region "Get Audition Model List By AcademicYear"
     Public Async Function GetAuditionModelListByAcademicYearAsync(AcademicYear As Guid, AuditionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionModel))
         'Parameters
-        Dim Params As String = $"AcademicYear={AcademicYear}&AuditionDependantsMask={AuditionDependantsMask}		"
+        Dim Params As String = $"AcademicYear={AcademicYear}&AuditionDependantsMask={AuditionDependantsMask}"
 
         'Return
         Return Await GetModelListAsync(Of AuditionModel)("Audition/GetAuditionModelListByAcademicYear", Params).ConfigureAwait(False)
@@ -774,7 +784,7 @@ Partial Public Class AuditionProxy
 #Region "Get Audition Model List By ActivityLevel"
     Public Async Function GetAuditionModelListByActivityLevelAsync(ActivityLevel As Guid, AuditionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionModel))
         'Parameters
-        Dim Params As String = $"ActivityLevel={ActivityLevel}&AuditionDependantsMask={AuditionDependantsMask}		"
+        Dim Params As String = $"ActivityLevel={ActivityLevel}&AuditionDependantsMask={AuditionDependantsMask}"
 
         'Return
         Return Await GetModelListAsync(Of AuditionModel)("Audition/GetAuditionModelListByActivityLevel", Params).ConfigureAwait(False)
@@ -784,7 +794,7 @@ Partial Public Class AuditionProxy
 #Region "Get Audition Model List By ActivitySection"
     Public Async Function GetAuditionModelListByActivitySectionAsync(ActivitySection As Guid, AuditionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionModel))
         'Parameters
-        Dim Params As String = $"ActivitySection={ActivitySection}&AuditionDependantsMask={AuditionDependantsMask}		"
+        Dim Params As String = $"ActivitySection={ActivitySection}&AuditionDependantsMask={AuditionDependantsMask}"
 
         'Return
         Return Await GetModelListAsync(Of AuditionModel)("Audition/GetAuditionModelListByActivitySection", Params).ConfigureAwait(False)
@@ -794,7 +804,7 @@ Partial Public Class AuditionProxy
 #Region "Get Audition Model List By LedgerCode"
     Public Async Function GetAuditionModelListByLedgerCodeAsync(LedgerCode As Guid, AuditionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionModel))
         'Parameters
-        Dim Params As String = $"LedgerCode={LedgerCode}&AuditionDependantsMask={AuditionDependantsMask}		"
+        Dim Params As String = $"LedgerCode={LedgerCode}&AuditionDependantsMask={AuditionDependantsMask}"
 
         'Return
         Return Await GetModelListAsync(Of AuditionModel)("Audition/GetAuditionModelListByLedgerCode", Params).ConfigureAwait(False)
