@@ -80,7 +80,12 @@ Partial Public Class AuditionSubjectProxy
                 End If
 
                 For Each SQL In AuditionSubjectModel.GetCreateSQLite(UseMasterDatabase)
-                    LocalDatabase.ExecuteLocalSQL(SQL, connection.Connection)
+                    Dim CreateResult = LocalDatabase.ExecuteLocalSQL(SQL, connection.Connection)
+                    If Not CreateResult.Success Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = CreateResult.ErrorContext
+                        Return ReplyContext
+                    End If
                 Next
                 ' False tells the caller that the table was created or recreated in this call.
                 ' True means the existing table was kept as it was.
@@ -196,7 +201,7 @@ Partial Public Class AuditionSubjectProxy
                                                 InsertLoadingCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             Else
                                                 InsertLoadingCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                                InsertLoadingCommand.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                                                InsertLoadingCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                             End If
                                             Await InsertLoadingCommand.ExecuteNonQueryAsync
                                         Catch ex As Exception
@@ -218,7 +223,7 @@ Partial Public Class AuditionSubjectProxy
                                                 InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             Else
-                                                InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                                InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                                 InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                             End If
                                             Await InsertCommand.ExecuteNonQueryAsync
@@ -226,11 +231,10 @@ Partial Public Class AuditionSubjectProxy
                                             ReplyContext.Success = False
                                             ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString())
                                             ReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCommand)
-                                            ' A failed insert leaves the loop instead of
-                                            ' returning. The transaction still reaches Commit, so
-                                            ' rows written before the failure are kept, and later
-                                            ' models are not written.
-                                            Exit For
+                                            ' A failed insert returns before Commit, so the
+                                            ' transaction rolls back every row written in this
+                                            ' call.
+                                            Return ReplyContext
                                         End Try
                                     End If
                                 Next
@@ -238,6 +242,7 @@ Partial Public Class AuditionSubjectProxy
                                 ReplyContext.Success = False
                                 ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString())
                                 ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & connection.Connection.ConnectionString
+                                Return ReplyContext
                             End Try
                         End Using
                     End Using
@@ -463,7 +468,7 @@ Partial Public Class AuditionSubjectProxy
     ''' <param name="Audition">The audition.</param>
     ''' <returns>Task&lt;ServerModelListReplyContext(Of AuditionSubjectModel)&gt;.</returns>
     Public Async Function GetAuditionSubjectModelListByAuditionAsync(Audition As Guid) As Task(Of ServerModelListReplyContext(Of AuditionSubjectModel))
-        Dim callPredicate = $"Audition={Audition}		"
+        Dim callPredicate = $"Audition={Audition}"
         Return Await GetModelListAsync(Of AuditionSubjectModel)("AuditionSubject/GetAuditionSubjectModelListByAudition", callPredicate).ConfigureAwait(False)
     End Function
 
@@ -473,7 +478,7 @@ Partial Public Class AuditionSubjectProxy
     ''' <param name="Subject">The subject.</param>
     ''' <returns>Task&lt;ServerModelListReplyContext(Of AuditionSubjectModel)&gt;.</returns>
     Public Async Function GetAuditionSubjectModelListBySubjectAsync(Subject As Guid) As Task(Of ServerModelListReplyContext(Of AuditionSubjectModel))
-        Dim callPredicate = $"Subject={Subject}		"
+        Dim callPredicate = $"Subject={Subject}"
         Return Await GetModelListAsync(Of AuditionSubjectModel)("AuditionSubject/GetAuditionSubjectModelListBySubject", callPredicate).ConfigureAwait(False)
     End Function
     ''' <summary>
