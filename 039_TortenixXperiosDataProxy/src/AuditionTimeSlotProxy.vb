@@ -82,8 +82,14 @@ Partial Public Class AuditionTimeSlotProxy
                 Dim CreateSQLite = AuditionTimeSlotModel.GetCreateSQLite(UseMasterDatabase)
 
                 For Each strExec As String In CreateSQLite
-                    LocalDatabase.ExecuteLocalSQL(strExec,
+                    Dim createresponse = LocalDatabase.ExecuteLocalSQL(strExec,
                                                   dbc.Connection)
+
+                    If Not createresponse.Success Then
+                        result.Success = False
+                        result.ErrorContext = createresponse.ErrorContext
+                        Return result
+                    End If
                 Next
 
                 'Return result
@@ -259,7 +265,7 @@ Partial Public Class AuditionTimeSlotProxy
                                     updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
                                 End If
 
                                 Await updateCmd.ExecuteNonQueryAsync
@@ -290,7 +296,7 @@ Partial Public Class AuditionTimeSlotProxy
                                     InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
                                     InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
                                 End If
 
@@ -301,7 +307,7 @@ Partial Public Class AuditionTimeSlotProxy
                                     .ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                     .ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCmd)
                                 End With
-                                Exit For
+                                Return result
                             End Try
 
                         End If
@@ -315,6 +321,7 @@ Partial Public Class AuditionTimeSlotProxy
                         .ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                         .ErrorContext.AdditionalInformation = "Connection String : " & dbc.Connection.ConnectionString
                     End With
+                    Return result
                 End Try
 
                 trans.Commit()
@@ -612,7 +619,7 @@ Partial Public Class AuditionTimeSlotProxy
 
 
         'Get the models
-        Dim Predicate As String = $"Audition={Audition}" & vbTab & vbTab
+        Dim Predicate As String = $"Audition={Audition}"
 
         Dim result = Await GetModelListAsync(Of AuditionTimeSlotModel)($"AuditionTimeSlot/GetAuditionTimeSlotModelListByAudition", Predicate).ConfigureAwait(False)
 
