@@ -15,7 +15,7 @@ Public Class AzureBlobManagerProxy
     Inherits TortenixBaseProxy
 
     Public Async Function ReadByteArrayAsync(AzureStoreAccount As AzureStoreAccountEnum, ContainerName As String, FolderName As String, BlobName As String) As Task(Of ServerObjectReplyContext(Of Byte()))
-        Dim FunctionArgs As String = String.Format("AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}", CStr(AzureStoreAccount), ContainerName, FolderName, BlobName)
+        Dim FunctionArgs As String = String.Format("AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}", CStr(AzureStoreAccount), Uri.EscapeDataString(If(ContainerName, "")), Uri.EscapeDataString(If(FolderName, "")), Uri.EscapeDataString(If(BlobName, "")))
         Return Await Me.GetObjectAsync(Of Byte())("AzureBlobManager/ReadByteArray", FunctionArgs)
     End Function
 
@@ -25,18 +25,18 @@ Public Class AzureBlobManagerProxy
         Return Await SaveByteArrayAsync(AzureStoreAccount, CustomerNo.ToString(), FolderName, BlobName, DataByteArray, ContentType, BlobCreateOption)
     End Function
     Public Async Function SaveByteArrayAsync(AzureStoreAccount As AzureStoreAccountEnum, ContainerName As String, FolderName As String, BlobName As String, DataByteArray As Byte(), ContentType As String, BlobCreateOption As BlobCreateOptionEnum) As Task(Of ServerReplyContext)
-        Dim FunctionArgs As String = String.Format("AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}&ContentType={4}&BlobCreateOption={5}", CStr(AzureStoreAccount), ContainerName, FolderName, BlobName, ContentType, CStr(BlobCreateOption))
+        Dim FunctionArgs As String = String.Format("AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}&ContentType={4}&BlobCreateOption={5}", CStr(AzureStoreAccount), Uri.EscapeDataString(If(ContainerName, "")), Uri.EscapeDataString(If(FolderName, "")), Uri.EscapeDataString(If(BlobName, "")), Uri.EscapeDataString(If(ContentType, "")), CStr(BlobCreateOption))
         Return Await Me.PostObjectAsync("AzureBlobManager/SaveByteArray", FunctionArgs, DataByteArray)
     End Function
 
     Public Async Function ListTortenixContainerAsync(AzureStoreAccount As AzureStoreAccountEnum, ContainerName As String, Optional FolderName As String = "") As Task(Of ServerObjectListReplyContext(Of String))
         ' The query string starts with "&" and sends the account as its numeric value.
-        Dim FunctionArgs As String = String.Format("&AzureStoreAccount={0}&ContainerName={1}&FolderName={2}", CInt(AzureStoreAccount), ContainerName, FolderName)
+        Dim FunctionArgs As String = String.Format("&AzureStoreAccount={0}&ContainerName={1}&FolderName={2}", CInt(AzureStoreAccount), Uri.EscapeDataString(If(ContainerName, "")), Uri.EscapeDataString(If(FolderName, "")))
         Return Await Me.GetObjectListAsync(Of String)("AzureBlobManager/ListTortenixContainer", FunctionArgs)
     End Function
 
     Public Async Function ListTortenixContainerURIAsync(AzureStoreAccount As AzureStoreAccountEnum, ContainerName As String, Optional FolderName As String = "") As Task(Of ServerObjectListReplyContext(Of String))
-        Dim FunctionArgs As String = String.Format("&AzureStoreAccount={0}&ContainerName={1}&FolderName={2}", CInt(AzureStoreAccount), ContainerName, FolderName)
+        Dim FunctionArgs As String = String.Format("&AzureStoreAccount={0}&ContainerName={1}&FolderName={2}", CInt(AzureStoreAccount), Uri.EscapeDataString(If(ContainerName, "")), Uri.EscapeDataString(If(FolderName, "")))
         Return Await Me.GetObjectListAsync(Of String)("AzureBlobManager/ListTortenixContainerURI", FunctionArgs)
     End Function
 
@@ -44,7 +44,7 @@ Public Class AzureBlobManagerProxy
     ''' LivePeriod defaults to 60 and is passed to the server unchanged.
     ''' </summary>
     Public Async Function GetContainerSecureURIAsync(AzureStoreAccount As AzureStoreAccountEnum, ContainerName As String, FolderName As String, BlobName As String, Optional LivePeriod As Integer = 60) As Task(Of ServerURIReplyContext)
-        Dim FunctionArgs As String = String.Format("&AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}&LivePeriod={4}", CInt(AzureStoreAccount), ContainerName, FolderName, BlobName, LivePeriod)
+        Dim FunctionArgs As String = String.Format("&AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}&LivePeriod={4}", CInt(AzureStoreAccount), Uri.EscapeDataString(If(ContainerName, "")), Uri.EscapeDataString(If(FolderName, "")), Uri.EscapeDataString(If(BlobName, "")), LivePeriod)
         Return Await Me.GetSecureURIAsync("GetContainerSecureURI", FunctionArgs)
     End Function
 
@@ -54,7 +54,7 @@ Public Class AzureBlobManagerProxy
     End Function
 
     Public Async Function DeleteBlobAsync(AzureStoreAccount As AzureStoreAccountEnum, ContainerName As String, FolderName As String, BlobName As String) As Task(Of ServerReplyContext)
-        Dim FunctionArgs As String = String.Format("AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}", CStr(AzureStoreAccount), ContainerName, FolderName, BlobName)
+        Dim FunctionArgs As String = String.Format("AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}", CStr(AzureStoreAccount), Uri.EscapeDataString(If(ContainerName, "")), Uri.EscapeDataString(If(FolderName, "")), Uri.EscapeDataString(If(BlobName, "")))
         Return Await Me.ExecuteAsync("AzureBlobManager/DeleteBlob", FunctionArgs)
     End Function
 
@@ -248,8 +248,8 @@ Public Class AzureBlobManagerProxy
 
             ' The whole file is read into memory before posting, so memory use grows with file
             ' size.
-            Dim CurrentFileStream As New IO.FileStream(FileName, IO.FileMode.Open, IO.FileAccess.Read)
-            Dim CurrentFileReader As New IO.BinaryReader(CurrentFileStream)
+            Using CurrentFileStream As New IO.FileStream(FileName, IO.FileMode.Open, IO.FileAccess.Read)
+            Using CurrentFileReader As New IO.BinaryReader(CurrentFileStream)
             Dim CurrentFileLength As Long = New IO.FileInfo(FileName).Length
 
             ' ReadBytes takes an Integer, so the Long length is narrowed. A file of 2 GiB or
@@ -258,6 +258,8 @@ Public Class AzureBlobManagerProxy
             CurrentFileStream.Close()
             CurrentFileStream.Dispose()
             CurrentFileReader.Close()
+            End Using
+            End Using
             ContentType = MimeTypeMap.GetExtensionMimeType(IO.Path.GetExtension(FileName))
 
             ' The upload itself goes through the server API, so BlobCreateOption is applied by
@@ -274,14 +276,14 @@ Public Class AzureBlobManagerProxy
 
     Public Async Function SaveTextAsync(AzureStoreAccount As AzureStoreAccountEnum, Text As String, ContainerName As String, FolderName As String, BlobName As String, ContentType As String, BlobCreateOption As BlobCreateOptionEnum) As Task(Of ServerReplyContext)
 
-        Dim FunctionArgs As String = String.Format("AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}&ContentType={4}&BlobCreateOption={5}", CStr(AzureStoreAccount), ContainerName, FolderName, BlobName, ContentType, CStr(BlobCreateOption))
+        Dim FunctionArgs As String = String.Format("AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}&ContentType={4}&BlobCreateOption={5}", CStr(AzureStoreAccount), Uri.EscapeDataString(If(ContainerName, "")), Uri.EscapeDataString(If(FolderName, "")), Uri.EscapeDataString(If(BlobName, "")), Uri.EscapeDataString(If(ContentType, "")), CStr(BlobCreateOption))
         Return Await Me.PostObjectAsync("AzureBlobManager/SaveText", FunctionArgs, Text)
 
     End Function
 
     Public Async Function ReadTextAsync(AzureStoreAccount As AzureStoreAccountEnum, ContainerName As String, FolderName As String, BlobName As String) As Task(Of ServerObjectReplyContext(Of String))
 
-        Dim FunctionArgs As String = String.Format("AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}", CStr(AzureStoreAccount), ContainerName, FolderName, BlobName)
+        Dim FunctionArgs As String = String.Format("AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}", CStr(AzureStoreAccount), Uri.EscapeDataString(If(ContainerName, "")), Uri.EscapeDataString(If(FolderName, "")), Uri.EscapeDataString(If(BlobName, "")))
         Return Await Me.GetObjectAsync(Of String)("AzureBlobManager/ReadText", FunctionArgs)
 
     End Function
