@@ -88,7 +88,12 @@ Public Class BankHolidayProxy
                 ' UseMasterDatabase flag as TableName.
                 Dim _CreateTable = BankHolidayModel.GetCreateSQLite(UseMasterDatabase)
                 For Each _sql In _CreateTable
-                    LocalDatabase.ExecuteLocalSQL(_sql, _DBConnection.Connection)
+                    Dim _CreateResult = LocalDatabase.ExecuteLocalSQL(_sql, _DBConnection.Connection)
+                    If Not _CreateResult.Success Then
+                        _Result.Success = False
+                        _Result.ErrorContext = _CreateResult.ErrorContext
+                        Return _Result
+                    End If
                 Next
                 _Result.ReplyObject = False
             End If
@@ -195,7 +200,7 @@ Public Class BankHolidayProxy
                                                 updateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             Else
                                                 updateCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                                updateCMD.Parameters.AddWithValue("@LastSyncDateTime", BankHoliday.LastSyncDateTime)
+                                                updateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", BankHoliday.LastSyncDateTime))
                                             End If
 
                                             Await updateCMD.ExecuteNonQueryAsync
@@ -217,7 +222,7 @@ Public Class BankHolidayProxy
                                                 InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
                                                 InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             Else
-                                                InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                                InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                                 InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", BankHoliday.LastSyncDateTime))
                                             End If
 
@@ -226,7 +231,7 @@ Public Class BankHolidayProxy
                                             _Result.Success = False
                                             _Result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                             _Result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCMD)
-                                            Exit For
+                                            Return _Result
                                         End Try
                                     End If
                                 Next
@@ -234,7 +239,7 @@ Public Class BankHolidayProxy
                                 _Result.Success = False
                                 _Result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                 _Result.ErrorContext.AdditionalInformation = $"Connection String : {_DBConnection.Connection.ConnectionString}"
-
+                                Return _Result
                             End Try
                             _transaction.Commit()
 
