@@ -243,15 +243,20 @@ Public MustInherit Class BaseProxy
 
                         Else
 
-                            Using _ResponseStream = Await _Response.Content.ReadAsStreamAsync.ConfigureAwait(False)
+                            Try
+                                Using _ResponseStream = Await _Response.Content.ReadAsStreamAsync.ConfigureAwait(False)
 
-                                Dim _payload = Await JsonSerializer.DeserializeAsync(Of T)(_ResponseStream, JsonSerializerOptions).ConfigureAwait(False)
+                                    Dim _payload = Await JsonSerializer.DeserializeAsync(Of T)(_ResponseStream, JsonSerializerOptions).ConfigureAwait(False)
 
-                                ' The server's reply replaces the blank one. A JSON body of
-                                ' "null" makes the result Nothing.
-                                ServerReplyContext = _payload
+                                    ' The server's reply replaces the blank one. A JSON body of
+                                    ' "null" makes the result Nothing.
+                                    ServerReplyContext = _payload
 
-                            End Using
+                                End Using
+                            Catch ex As Exception When httpMethod.Method = "POST"
+                                ' The server has already accepted the POST, so it is not sent again.
+                                ServerReplyContext.SetFatalError(URL, ex, URL, "")
+                            End Try
 
                         End If
                     End Using
@@ -277,8 +282,8 @@ Public MustInherit Class BaseProxy
                     Exit While
                 End If
             Catch ex As Exception
-                ' Also covers JSON read failures and a missing BaseAddress, which are retried
-                ' like network errors.
+                ' Also covers JSON read failures on non-POST requests and a missing BaseAddress,
+                ' which are retried like network errors.
                 If _tries > 4 Then
                     ServerReplyContext.SetFatalError(URL, ex, URL, "")
                     Exit While
