@@ -65,7 +65,12 @@ Public Class BookerProxy
 				'we need to create table 
 				Dim CreateSQL = BookerModel.GetCreateSQLite(Me.UseMasterDatabase)
 				For Each cSQL In CreateSQL
-					LocalDatabase.ExecuteLocalSQL(cSQL, CN.Connection)
+					Dim CreateReply = LocalDatabase.ExecuteLocalSQL(cSQL, CN.Connection)
+					If Not CreateReply.Success Then
+						ServerReply.Success = False
+						ServerReply.ErrorContext = CreateReply.ErrorContext
+						Return ServerReply
+					End If
 				Next
 
 				' False tells the caller the table was freshly created rather than reused.
@@ -134,21 +139,21 @@ Public Class BookerProxy
 	End Function
 
 	Public Async Function GetBookerModelListByTownAsync(Town As String) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of BookerModel))
-		Dim Predicate = String.Format("Town={0}", Town)
+		Dim Predicate = String.Format("Town={0}", Uri.EscapeDataString(If(Town, "")))
 		Return Await GetModelListAsync(Of BookerModel)("Booker/GetBookerModelListByTown", Predicate).ConfigureAwait(False)
 	End Function
 	Public Async Function GetBookerModelListByEmailAsync(Email As String) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of BookerModel))
-		Dim Predicate = String.Format("Email={0}", Email)
+		Dim Predicate = String.Format("Email={0}", Uri.EscapeDataString(If(Email, "")))
 		Return Await GetModelListAsync(Of BookerModel)("Booker/GetBookerModelListByEmail", Predicate).ConfigureAwait(False)
 	End Function
 	Public Async Function GetBookerModelListByWorkEmailAsync(WorkEmail As String) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of BookerModel))
-		Dim Predicate = String.Format("WorkEmail={0}", WorkEmail)
+		Dim Predicate = String.Format("WorkEmail={0}", Uri.EscapeDataString(If(WorkEmail, "")))
 		Return Await GetModelListAsync(Of BookerModel)("Booker/GetBookerModelListByWorkEmail", Predicate).ConfigureAwait(False)
 	End Function
 	Public Async Function GetBookerModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmailAsync(Individual As Boolean, ContactName As String, FirstName As String, LastName As String, Email As String, FinanceEmail As String) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of BookerModel))
 		' Predicates are query-string pairs joined with &. A Boolean is formatted as True or
 		' False.
-		Dim Predicate = String.Format("Individual={0}&ContactName={1}&FirstName={2}&LastName={3}&Email={4}&FinanceEmail={5}", Individual, ContactName, FirstName, LastName, Email, FinanceEmail)
+		Dim Predicate = String.Format("Individual={0}&ContactName={1}&FirstName={2}&LastName={3}&Email={4}&FinanceEmail={5}", Individual, Uri.EscapeDataString(If(ContactName, "")), Uri.EscapeDataString(If(FirstName, "")), Uri.EscapeDataString(If(LastName, "")), Uri.EscapeDataString(If(Email, "")), Uri.EscapeDataString(If(FinanceEmail, "")))
 		Return Await GetModelListAsync(Of BookerModel)("Booker/GetBookerModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmail", Predicate).ConfigureAwait(False)
 	End Function
 
@@ -269,7 +274,7 @@ Public Class BookerProxy
 											Else
 												SQLUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 
-												SQLUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", Booker.LastSyncDateTime)
+												SQLUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Booker.LastSyncDateTime))
 											End If
 
 											Await SQLUpdateCommand.ExecuteNonQueryAsync
@@ -292,7 +297,7 @@ Public Class BookerProxy
 
 												SQLInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 											Else
-												SQLInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+												SQLInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 												SQLInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Booker.LastSyncDateTime))
 											End If
 
@@ -301,7 +306,7 @@ Public Class BookerProxy
 											ServerReply.Success = False
 											ServerReply.ErrorContext = GetErrorContext(ex, Reflection.MethodInfo.GetCurrentMethod.ToString)
 											ServerReply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(SQLInsertCommand)
-											Exit For
+											Return ServerReply
 										End Try
 									End If
 
@@ -310,6 +315,7 @@ Public Class BookerProxy
 								ServerReply.Success = False
 								ServerReply.ErrorContext = GetErrorContext(ex, Reflection.MethodInfo.GetCurrentMethod.ToString)
 								ServerReply.ErrorContext.AdditionalInformation = "Connection String : " & SQLCon.Connection.ConnectionString
+								Return ServerReply
 							End Try
 							SQLTrn.Commit()
 						End Using
@@ -542,22 +548,22 @@ Public Class BookerProxy
 	End Function
 	Public Async Function GetBookerModelListByBookerAsync(Booker As System.Guid) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of BookerModel))
 
-		Dim Predicate = String.Format("Booker={0}" & vbTab & vbTab, Booker)
+		Dim Predicate = String.Format("Booker={0}", Booker)
 		Return Await GetModelListAsync(Of BookerModel)("Booker/GetBookerModelListByBooker", Predicate).ConfigureAwait(False)
 	End Function
 	Public Async Function GetBookerModelListByContactNameContactIDAsync(ContactName As String, ContactID As System.Guid) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of BookerModel))
 
-		Dim Predicate = String.Format("ContactName={0}&ContactID={1}", ContactName, ContactID)
+		Dim Predicate = String.Format("ContactName={0}&ContactID={1}", Uri.EscapeDataString(If(ContactName, "")), ContactID)
 		Return Await GetModelListAsync(Of BookerModel)("Booker/GetBookerModelListByContactNameContactID", Predicate).ConfigureAwait(False)
 	End Function
 	Public Async Function GetBookerModelListByLastNameContactIDAsync(LastName As String, ContactID As System.Guid) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of BookerModel))
 
-		Dim Predicate = String.Format("LastName={0}&ContactID={1}", LastName, ContactID)
+		Dim Predicate = String.Format("LastName={0}&ContactID={1}", Uri.EscapeDataString(If(LastName, "")), ContactID)
 		Return Await GetModelListAsync(Of BookerModel)("Booker/GetBookerModelListByLastNameContactID", Predicate).ConfigureAwait(False)
 	End Function
 	Public Async Function GetBookerModelListByPostCodeAsync(PostCode As String) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of BookerModel))
 
-		Dim Predicate = String.Format("PostCode={0}", PostCode)
+		Dim Predicate = String.Format("PostCode={0}", Uri.EscapeDataString(If(PostCode, "")))
 		Return Await GetModelListAsync(Of BookerModel)("Booker/GetBookerModelListByPostCode", Predicate).ConfigureAwait(False)
 	End Function
 
