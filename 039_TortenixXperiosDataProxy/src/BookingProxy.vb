@@ -52,7 +52,7 @@ Public Class BookingProxy
                                        PupilLastName As String,
                                        ServiceCategory As Integer) As Task(Of ServerModelListReplyContext(Of Booking_CheckForDuplicateApplicationModel))
 
-        Dim Args As String = $"ContactID={ContactID}&PupilID={PupilID}&ActivityID={ActivityID}&PupilFirstName={PupilFirstName}&PupilLastName={PupilLastName}&ServiceCategory={ServiceCategory}"
+        Dim Args As String = $"ContactID={ContactID}&PupilID={PupilID}&ActivityID={ActivityID}&PupilFirstName={System.Net.WebUtility.UrlEncode(PupilFirstName)}&PupilLastName={System.Net.WebUtility.UrlEncode(PupilLastName)}&ServiceCategory={ServiceCategory}"
         Return Await GetModelListAsync(Of Booking_CheckForDuplicateApplicationModel)("Booking/CheckForDuplicateApplication", Args).ConfigureAwait(False)
 
     End Function
@@ -79,7 +79,7 @@ Public Class BookingProxy
 
 
     Public Async Function GetBookingModelListByInterestSourceAsync(InterestSource As Guid, BookingDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of BookingModel))
-        Dim Args As String = $"InterestSource={InterestSource}&BookingDependantsMask={BookingDependantsMask}		"
+        Dim Args As String = $"InterestSource={InterestSource}&BookingDependantsMask={BookingDependantsMask}"
         Return Await GetModelListAsync(Of BookingModel)("Booking/GetBookingModelListByInterestSource", Args).ConfigureAwait(False)
     End Function
 
