@@ -33,7 +33,7 @@ Public Class BursaryProxy
     ''' <summary>
     ''' Returns True when the local table already existed at the expected version, and False
     ''' when it had to be created or rebuilt. Success is False only when the version check, the
-    ''' existence check or the drop fails.
+    ''' existence check, the drop or a create statement fails.
     ''' </summary>
     Public Function ValidateLocalTable() As ServerObjectReplyContext(Of Boolean)
 
@@ -75,7 +75,12 @@ Public Class BursaryProxy
                 End If
                 Dim sql As List(Of String) = BursaryModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each SQLItem As String In sql
-                    LocalDatabase.ExecuteLocalSQL(SQLItem, sqLiteManager.Connection)
+                    Dim CreateResult As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQLItem, sqLiteManager.Connection)
+                    If CreateResult.Success = False Then
+                        ReturnContext.Success = False
+                        ReturnContext.ErrorContext = CreateResult.ErrorContext
+                        Return ReturnContext
+                    End If
                 Next
                 ' False here means the table was just built, not that the call failed. Success
                 ' keeps the value it already had.
@@ -223,7 +228,7 @@ Public Class BursaryProxy
                                             UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                         Else
                                             UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+                                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Model.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                         End If
 
                                         Try
@@ -251,7 +256,7 @@ Public Class BursaryProxy
                                             ' The model has just been created here but has not been synced to the Server yet
                                             ' so a  ModifiedDateTime will be created here and a null LastSync date
                                             InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                            InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+                                            InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Model.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                         End If
                                         Try
                                             Await InsertCommand.ExecuteNonQueryAsync
@@ -271,7 +276,7 @@ Public Class BursaryProxy
                                 ReturnContext.Success = False
                                 ReturnContext.ErrorContext = GetErrorContext(ex2, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 ReturnContext.ErrorContext.AdditionalInformation = "Connection String : " + sqLiteManager.Connection.ConnectionString
-
+                                Return ReturnContext
                             End Try
 
                         End Using
@@ -388,6 +393,8 @@ Public Class BursaryProxy
                     ReturnContext.ErrorContext = GetErrorContext(ex2, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     ReturnContext.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(cmd)
 
+                Finally
+                    cmd.Dispose()
                 End Try
 
                 sqlLiteTransaction.Commit()
