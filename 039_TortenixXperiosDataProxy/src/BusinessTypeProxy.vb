@@ -83,7 +83,12 @@ Public Class BusinessTypeProxy
                 ' class reads and writes.
                 Dim cmdList As List(Of String) = Models.BusinessTypeModel.GetCreateSQLite(UseMasterDatabase)
                 For Each cmd As String In cmdList
-                    LocalDatabase.ExecuteLocalSQL(cmd, db.Connection)
+                    Dim createResponse = LocalDatabase.ExecuteLocalSQL(cmd, db.Connection)
+                    If Not createResponse.Success Then
+                        replyContext.Success = False
+                        replyContext.ErrorContext = createResponse.ErrorContext
+                        Return replyContext
+                    End If
                 Next
 
                 ' False tells the caller the table was just created and is empty, so the data
@@ -193,7 +198,7 @@ Public Class BusinessTypeProxy
                                 cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                             Else
                                 cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                             End If
 
                             Try
@@ -215,7 +220,7 @@ Public Class BusinessTypeProxy
                                 cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                             Else
-                                cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                             End If
 
@@ -235,6 +240,7 @@ Public Class BusinessTypeProxy
                     replyContext.Success = False
                     replyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     replyContext.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
+                    Return replyContext
                 End Try
 
                 ' Commit makes every insert and update in the batch visible together.
