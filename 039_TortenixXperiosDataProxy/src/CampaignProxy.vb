@@ -60,7 +60,13 @@ Public Class CampaignProxy
                            'create table
                            Dim lstStatements As List(Of String) = Tortenix.Xperios.Models.CampaignModel.GetCreateSQLite(UseMasterDatabase)
                            For Each strSQL In lstStatements
-                               LocalDatabase.ExecuteLocalSQL(strSQL, Db.Connection)
+                               With LocalDatabase.ExecuteLocalSQL(strSQL, Db.Connection)
+                                   If Not .Success Then
+                                       MobjReply.Success = False
+                                       MobjReply.ErrorContext = .ErrorContext
+                                       Return MobjReply
+                                   End If
+                               End With
                            Next
                            ' False tells the caller the table was just created or rebuilt, so it
                            ' now holds no rows. True means it already existed at the current
@@ -103,13 +109,13 @@ Public Class CampaignProxy
 			' one transaction.
 			Using tx As SqliteTransaction = Db.Connection.BeginTransaction(True)
 				Try
-					Dim insertCmd As New SqliteCommand("Select [Campaign] from " + strObjectTableName + " where Campaign = @Campaign" + "", Db.Connection, tx)
+					Using insertCmd As New SqliteCommand("Select [Campaign] from " + strObjectTableName + " where Campaign = @Campaign" + "", Db.Connection, tx)
 					insertCmd.CommandType = CommandType.Text
 					' The update leaves RecordDeleted alone, so a row that was soft-deleted
 					' stays hidden from lookups after it is updated.
-					Dim updateCmd As New SqliteCommand("Update " + strObjectTableName + " Set [Campaign] = @Campaign,[CampaignDsc] = @CampaignDsc,[Archive] = @Archive,[ModifiedDateTime] = @ModifiedDateTime, [LastSyncDateTime] = @LastSyncDateTime Where  [Campaign]= @Campaign", Db.Connection, tx)
+					Using updateCmd As New SqliteCommand("Update " + strObjectTableName + " Set [Campaign] = @Campaign,[CampaignDsc] = @CampaignDsc,[Archive] = @Archive,[ModifiedDateTime] = @ModifiedDateTime, [LastSyncDateTime] = @LastSyncDateTime Where  [Campaign]= @Campaign", Db.Connection, tx)
 					updateCmd.CommandType = CommandType.Text
-					Dim insertUpdateCmd As New SqliteCommand("Insert into " + strObjectTableName + "([Campaign],[CampaignDsc],[Archive],[ModifiedDateTime],[LastSyncDateTime]," +
+					Using insertUpdateCmd As New SqliteCommand("Insert into " + strObjectTableName + "([Campaign],[CampaignDsc],[Archive],[ModifiedDateTime],[LastSyncDateTime]," +
 	"[RecordDeleted]) values (@Campaign,@CampaignDsc,@Archive,@ModifiedDateTime,@LastSyncDateTime,0)", Db.Connection, tx)
 					insertUpdateCmd.CommandType = CommandType.Text
 					For Each CampaignModel As CampaignModel In CampaignModels
@@ -152,7 +158,7 @@ Public Class CampaignProxy
 										.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 									Else
 										.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-										.Parameters.AddWithValue("@LastSyncDateTime", CampaignModel.LastSyncDateTime)
+										.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", CampaignModel.LastSyncDateTime))
 									End If
 								End With
 								Await updateCmd.ExecuteNonQueryAsync
@@ -173,7 +179,7 @@ Public Class CampaignProxy
 										.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 										.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 									Else
-										.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+										.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 										.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", CampaignModel.LastSyncDateTime))
 									End If
 								End With
@@ -182,17 +188,20 @@ Public Class CampaignProxy
 								MobjReply.Success = False
 								MobjReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 								MobjReply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(insertUpdateCmd)
-								' An insert failure only leaves the loop. The commit below
-								' still runs, so rows written before the failing one are kept
-								' while the reply reports failure.
-								Exit For
+								' Returning here leaves the transaction without a commit, so
+								' disposing it rolls back every row written earlier in this call.
+								Return MobjReply
 							End Try
 						End If
 					Next
+					End Using
+					End Using
+					End Using
 				Catch ex As Exception
 					MobjReply.Success = False
 					MobjReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 					MobjReply.ErrorContext.AdditionalInformation = "Connection String : " & Db.Connection.ConnectionString
+					Return MobjReply
 				End Try
 				tx.Commit()
 			End Using
