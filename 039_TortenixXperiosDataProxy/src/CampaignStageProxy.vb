@@ -75,7 +75,12 @@ Public Class CampaignStageProxy
                 End If
                 Dim assetStatusTypeList = CampaignStageModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sql In assetStatusTypeList
-                    LocalDatabase.ExecuteLocalSQL(sql, dbConnection.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(sql, dbConnection.Connection)
+                    If createReply.Success = False Then
+                        reply.Success = createReply.Success
+                        reply.ErrorContext = createReply.ErrorContext
+                        Return reply
+                    End If
                 Next
                 ' False tells the caller the table was just created or rebuilt and so holds no
                 ' rows. True means the table already existed at the required version.
@@ -186,7 +191,7 @@ Public Class CampaignStageProxy
                                     updateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     updateCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    updateCMD.Parameters.AddWithValue("@LastSyncDateTime", CampaignStageModel.LastSyncDateTime)
+                                    updateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", CampaignStageModel.LastSyncDateTime))
                                 End If
                                 Await updateCMD.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -207,7 +212,7 @@ Public Class CampaignStageProxy
                                     insertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    insertCMD.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    insertCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     insertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", CampaignStageModel.LastSyncDateTime))
                                 End If
                                 Await insertCMD.ExecuteNonQueryAsync
@@ -215,10 +220,7 @@ Public Class CampaignStageProxy
                                 reply.Success = False
                                 reply.ErrorContext = GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                 reply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(insertCMD)
-                                ' Exit For still reaches the Commit below, so rows written
-                                ' before this failure are kept while the reply reports the
-                                ' error.
-                                Exit For
+                                Return reply
                             End Try
                         End If
 
@@ -227,9 +229,8 @@ Public Class CampaignStageProxy
                     reply.Success = False
                     reply.ErrorContext = GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                     reply.ErrorContext.AdditionalInformation = $"Connection String : {dbConnection.Connection.ConnectionString}"
+                    Return reply
                 End Try
-                ' Commit also runs after the outer Catch has recorded an error, so every
-                ' statement that completed before the failure stays in the table.
                 Transaction.Commit()
             End Using
         End Using
@@ -440,7 +441,7 @@ Public Class CampaignStageProxy
 
     Public Async Function GetCampaignStageModelListByCampaignAsync(Campaign As Guid) As Task(Of ServerModelListReplyContext(Of CampaignStageModel))
 
-        Dim parameters As String = $"Campaign={Campaign}		"
+        Dim parameters As String = $"Campaign={Campaign}"
         Return Await GetModelListAsync(Of CampaignStageModel)("CampaignStage/GetCampaignStageModelListByCampaign", parameters).ConfigureAwait(False)
 
     End Function
