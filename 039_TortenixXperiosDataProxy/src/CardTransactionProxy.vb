@@ -76,7 +76,12 @@ Public Class CardTransactionProxy
                 l_retvals = CardTransactionModel.GetCreateSQLite(Me.UseMasterDatabase)
 
                 For Each s In l_retvals
-                    LocalDatabase.ExecuteLocalSQL(s, DBC.Connection)
+                    Dim l_created = LocalDatabase.ExecuteLocalSQL(s, DBC.Connection)
+                    If l_created.Success = False Then
+                        l_reply.Success = False
+                        l_reply.ErrorContext = l_created.ErrorContext
+                        Return l_reply
+                    End If
                 Next
                 ' False tells the caller the table was just created and is empty. True means
                 ' it already existed at the current version.
@@ -263,7 +268,7 @@ Public Class CardTransactionProxy
                                     ' locally. The model's own LastSyncDateTime is kept so the
                                     ' last server sync point is not lost.
                                     l_updatecommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    l_updatecommand.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                    l_updatecommand.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
                                 Await l_updatecommand.ExecuteNonQueryAsync
@@ -299,7 +304,7 @@ Public Class CardTransactionProxy
                                     l_insertcommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     l_insertcommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    l_insertcommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    l_insertcommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     l_insertcommand.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
@@ -308,7 +313,7 @@ Public Class CardTransactionProxy
                                 l_reply.Success = False
                                 l_reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 l_reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(l_insertcommand)
-                                Exit For
+                                Return l_reply
                             End Try
                         End If
                     Next
@@ -316,6 +321,7 @@ Public Class CardTransactionProxy
                     l_reply.Success = False
                     l_reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     l_reply.ErrorContext.AdditionalInformation = "Connection String : " & DBC.Connection.ConnectionString
+                    Return l_reply
                 End Try
                 l_dbtransaction.Commit()
             End Using
@@ -533,17 +539,17 @@ Public Class CardTransactionProxy
     End Function
 
     Public Async Function GetCardTransactionModelListByParentCardTransactionAsync(ParentCardTransaction As Guid) As Task(Of ServerModelListReplyContext(Of CardTransactionModel))
-        Dim l_urlsuffixstring = String.Format($"ParentCardTransaction={{0}}		", ParentCardTransaction)
+        Dim l_urlsuffixstring = String.Format($"ParentCardTransaction={{0}}", ParentCardTransaction)
         Dim l_response = Await Me.GetModelListAsync(Of CardTransactionModel)("CardTransaction/GetCardTransactionModelListByParentCardTransaction", l_urlsuffixstring).ConfigureAwait(False)
         Return l_response
     End Function
     Public Async Function GetCardTransactionModelListByInvoiceTransIDAsync(InvoiceTransID As Guid) As Task(Of ServerModelListReplyContext(Of CardTransactionModel))
-        Dim l_urlsuffixstring = String.Format($"InvoiceTransID={{0}}		", InvoiceTransID)
+        Dim l_urlsuffixstring = String.Format($"InvoiceTransID={{0}}", InvoiceTransID)
         Dim l_response = Await Me.GetModelListAsync(Of CardTransactionModel)("CardTransaction/GetCardTransactionModelListByInvoiceTransID", l_urlsuffixstring).ConfigureAwait(False)
         Return l_response
     End Function
     Public Async Function GetCardTransactionModelListByPaymentScheduleLineAsync(PaymentScheduleLine As Guid) As Task(Of ServerModelListReplyContext(Of CardTransactionModel))
-        Dim l_urlsuffixstring = String.Format($"PaymentScheduleLine={{0}}		", PaymentScheduleLine)
+        Dim l_urlsuffixstring = String.Format($"PaymentScheduleLine={{0}}", PaymentScheduleLine)
         Dim l_response = Await Me.GetModelListAsync(Of CardTransactionModel)("CardTransaction/GetCardTransactionModelListByPaymentScheduleLine", l_urlsuffixstring).ConfigureAwait(False)
         Return l_response
     End Function
