@@ -93,7 +93,12 @@ Public Class CentreProxy
 			Dim createStatements As List(Of String) = CentreModel.GetCreateSQLite(UseMasterDatabase)
 
 			For Each createStatement In createStatements
-				ExecuteLocalSQL(createStatement, DatabaseConnection.Connection)
+				Dim returnCreate As ServerReplyContext = ExecuteLocalSQL(createStatement, DatabaseConnection.Connection)
+				If Not returnCreate.Success Then
+					returnContext.Success = False
+					returnContext.ErrorContext = returnCreate.ErrorContext
+					Return returnContext
+				End If
 			Next
 
 			' False tells the caller the table is newly created and holds no rows yet.
@@ -158,12 +163,12 @@ Public Class CentreProxy
 #Region "List Ups"
 
 	Public Async Function GetCentreModelListByLastNameContactIDAsync(LastName As String, ContactID As Guid, CentreDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of CentreModel))
-		Dim APIPredicate As String = $"LastName={LastName}&ContactID={ContactID}&CentreDependantsMask={CentreDependantsMask}"
+		Dim APIPredicate As String = $"LastName={Uri.EscapeDataString(If(LastName, ""))}&ContactID={ContactID}&CentreDependantsMask={CentreDependantsMask}"
 		Return Await Me.GetModelListAsync(Of CentreModel)("Centre/GetCentreModelListByLastNameContactID", APIPredicate).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetCentreModelListByPostCodeAsync(PostCode As String, CentreDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of CentreModel))
-		Dim APIPredicate As String = $"PostCode={PostCode}&CentreDependantsMask={CentreDependantsMask}"
+		Dim APIPredicate As String = $"PostCode={Uri.EscapeDataString(If(PostCode, ""))}&CentreDependantsMask={CentreDependantsMask}"
 		Return Await Me.GetModelListAsync(Of CentreModel)("Centre/GetCentreModelListByPostCode", APIPredicate).ConfigureAwait(False)
 	End Function
 
@@ -173,22 +178,22 @@ Public Class CentreProxy
     End Function
 
     Public Async Function GetCentreModelListByTownAsync(Town As String, CentreDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of CentreModel))
-        Dim APIPredicate As String = $"Town={Town}&CentreDependantsMask={CentreDependantsMask}"
+        Dim APIPredicate As String = $"Town={Uri.EscapeDataString(If(Town, ""))}&CentreDependantsMask={CentreDependantsMask}"
         Return Await Me.GetModelListAsync(Of CentreModel)("Centre/GetCentreModelListByTown", APIPredicate).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCentreModelListByEmailAsync(Email As String, CentreDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of CentreModel))
-        Dim APIPredicate As String = $"Email={Email}&CentreDependantsMask={CentreDependantsMask}"
+        Dim APIPredicate As String = $"Email={Uri.EscapeDataString(If(Email, ""))}&CentreDependantsMask={CentreDependantsMask}"
         Return Await Me.GetModelListAsync(Of CentreModel)("Centre/GetCentreModelListByEmail", APIPredicate).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCentreModelListByWorkEmailAsync(WorkEmail As String, CentreDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of CentreModel))
-        Dim APIPredicate As String = $"WorkEmail={WorkEmail}&CentreDependantsMask={CentreDependantsMask}"
+        Dim APIPredicate As String = $"WorkEmail={Uri.EscapeDataString(If(WorkEmail, ""))}&CentreDependantsMask={CentreDependantsMask}"
         Return Await Me.GetModelListAsync(Of CentreModel)("Centre/GetCentreModelListByWorkEmail", APIPredicate).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCentreModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmailAsync(Individual As Boolean, ContactName As String, FirstName As String, LastName As String, Email As String, FinanceEmail As String, CentreDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of CentreModel))
-        Dim APIPredicate As String = $"Individual={Individual}&ContactName={ContactName}&FirstName={FirstName}&LastName={LastName}&Email={Email}&FinanceEmail={FinanceEmail}&CentreDependantsMask={CentreDependantsMask}"
+        Dim APIPredicate As String = $"Individual={Individual}&ContactName={Uri.EscapeDataString(If(ContactName, ""))}&FirstName={Uri.EscapeDataString(If(FirstName, ""))}&LastName={Uri.EscapeDataString(If(LastName, ""))}&Email={Uri.EscapeDataString(If(Email, ""))}&FinanceEmail={Uri.EscapeDataString(If(FinanceEmail, ""))}&CentreDependantsMask={CentreDependantsMask}"
         Return Await Me.GetModelListAsync(Of CentreModel)("Centre/GetCentreModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmail", APIPredicate).ConfigureAwait(False)
     End Function
 
@@ -342,7 +347,7 @@ Public Class CentreProxy
 											updateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
 										Else
 											updateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-											updateCommand.Parameters.AddWithValue("@LastSyncDateTime", centre.LastSyncDateTime)
+											updateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{centre.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 										End If
 
 										Await updateCommand.ExecuteNonQueryAsync().ConfigureAwait(False)
@@ -370,7 +375,7 @@ Public Class CentreProxy
 											insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 											insertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
 										Else
-											insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+											insertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
 											insertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{centre.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 										End If
 
@@ -392,6 +397,8 @@ Public Class CentreProxy
 							returnContext.Success = False
 							returnContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
 							returnContext.ErrorContext.AdditionalInformation = "Connection String : " & DatabaseConnection.Connection.ConnectionString
+
+							Return returnContext
 
 						End Try
 
@@ -668,50 +675,50 @@ Public Class CentreProxy
 
 	Public Async Function CentreLookupByContactNameContactIDAsync(ContactName As String, ContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKCentreModel))
 		Dim tableName As String = If(UseMasterDatabase, "tblCentreMaster", "tblCentre")
-		Dim Predicate As String = String.Format($"{tableName}.ContactName = '{{0}}' And {tableName}.ContactID = '{{1}}'", EscapeSQLiteText(ContactName), ContactID)
+		Dim Predicate As String = String.Format($"ContactName = '{{0}}' And ContactID = '{{1}}'", EscapeSQLiteText(ContactName), ContactID)
 		Return Await CentreLookupAsync(Predicate)
 	End Function
 
 	Public Async Function CentreLookupByLastNameContactIDAsync(LastName As String, ContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKCentreModel))
 		Dim tableName As String = If(UseMasterDatabase, "tblCentreMaster", "tblCentre")
-		Dim Predicate As String = String.Format($"{tableName}.LastName = '{{0}}' And {tableName}.ContactID = '{{1}}'", EscapeSQLiteText(LastName), ContactID)
+		Dim Predicate As String = String.Format($"LastName = '{{0}}' And ContactID = '{{1}}'", EscapeSQLiteText(LastName), ContactID)
 		Return Await CentreLookupAsync(Predicate)
 	End Function
 
 	Public Async Function CentreLookupByPostCodeAsync(PostCode As String) As Task(Of ServerLKModelListReplyContext(Of LKCentreModel))
 		Dim tableName As String = If(UseMasterDatabase, "tblCentreMaster", "tblCentre")
-		Dim Predicate As String = String.Format($"{tableName}.PostCode = '{{0}}'", EscapeSQLiteText(PostCode))
+		Dim Predicate As String = String.Format($"PostCode = '{{0}}'", EscapeSQLiteText(PostCode))
 		Return Await CentreLookupAsync(Predicate)
 	End Function
 
 	Public Async Function CentreLookupByZendevioContactIDAsync(ZendevioContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKCentreModel))
 		Dim tableName As String = If(UseMasterDatabase, "tblCentreMaster", "tblCentre")
-		Dim Predicate As String = String.Format($"{tableName}.ZendevioContactID = '{{0}}'", ZendevioContactID)
+		Dim Predicate As String = String.Format($"ZendevioContactID = '{{0}}'", ZendevioContactID)
 		Return Await CentreLookupAsync(Predicate)
 	End Function
 
 	Public Async Function CentreLookupByTownAsync(Town As String) As Task(Of ServerLKModelListReplyContext(Of LKCentreModel))
 		Dim tableName As String = If(UseMasterDatabase, "tblCentreMaster", "tblCentre")
-		Dim Predicate As String = String.Format($"{tableName}.Town = '{{0}}'", EscapeSQLiteText(Town))
+		Dim Predicate As String = String.Format($"Town = '{{0}}'", EscapeSQLiteText(Town))
 		Return Await CentreLookupAsync(Predicate)
 	End Function
 
 	Public Async Function CentreLookupByEmailAsync(Email As String) As Task(Of ServerLKModelListReplyContext(Of LKCentreModel))
 		Dim tableName As String = If(UseMasterDatabase, "tblCentreMaster", "tblCentre")
-		Dim Predicate As String = String.Format($"{tableName}.Email = '{{0}}'", EscapeSQLiteText(Email))
+		Dim Predicate As String = String.Format($"Email = '{{0}}'", EscapeSQLiteText(Email))
 		Return Await CentreLookupAsync(Predicate)
 	End Function
 
 	Public Async Function CentreLookupByWorkEmailAsync(WorkEmail As String) As Task(Of ServerLKModelListReplyContext(Of LKCentreModel))
 		Dim tableName As String = If(UseMasterDatabase, "tblCentreMaster", "tblCentre")
-		Dim Predicate As String = String.Format($"{tableName}.WorkEmail = '{{0}}'", EscapeSQLiteText(WorkEmail))
+		Dim Predicate As String = String.Format($"WorkEmail = '{{0}}'", EscapeSQLiteText(WorkEmail))
 		Return Await CentreLookupAsync(Predicate)
 	End Function
 
     Public Async Function CentreLookupByIndividualContactNameFirstNameLastNameEmailFinanceEmailAsync(Individual As Boolean, ContactName As String, FirstName As String, LastName As String, Email As String, FinanceEmail As String) As Task(Of ServerLKModelListReplyContext(Of LKCentreModel))
         Dim tableName As String = If(UseMasterDatabase, "tblCentreMaster", "tblCentre")
         ' Individual is formatted as Boolean text, "True" or "False", inside the quotes.
-        Dim Predicate As String = String.Format($"{tableName}.Individual = '{{0}}' And {tableName}.ContactName = '{{1}}' And {tableName}.FirstName = '{{2}}' And {tableName}.LastName = '{{3}}' And {tableName}.Email = '{{4}}' And {tableName}.FinanceEmail = '{{5}}'", Individual, EscapeSQLiteText(ContactName), EscapeSQLiteText(FirstName), EscapeSQLiteText(LastName), EscapeSQLiteText(Email), EscapeSQLiteText(FinanceEmail))
+        Dim Predicate As String = String.Format($"Individual = '{{0}}' And ContactName = '{{1}}' And FirstName = '{{2}}' And LastName = '{{3}}' And Email = '{{4}}' And FinanceEmail = '{{5}}'", Individual, EscapeSQLiteText(ContactName), EscapeSQLiteText(FirstName), EscapeSQLiteText(LastName), EscapeSQLiteText(Email), EscapeSQLiteText(FinanceEmail))
         Return Await CentreLookupAsync(Predicate)
     End Function
 
@@ -733,27 +740,27 @@ Public Class CentreProxy
 	End Function
 
     Public Async Function GetCentreModelListByAreaAsync(Area As Guid, CentreDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of CentreModel))
-        Dim APIPredicate As String = $"Area={Area}&CentreDependantsMask={CentreDependantsMask}		"
+        Dim APIPredicate As String = $"Area={Area}&CentreDependantsMask={CentreDependantsMask}"
         Return Await Me.GetModelListAsync(Of CentreModel)("Centre/GetCentreModelListByArea", APIPredicate).ConfigureAwait(False)
     End Function
 
 	Public Async Function GetCentreModelListByCentreIDAsync(CentreID As Guid, CentreDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of CentreModel))
-        Dim APIPredicate As String = $"CentreID={CentreID}&CentreDependantsMask={CentreDependantsMask}		"
+        Dim APIPredicate As String = $"CentreID={CentreID}&CentreDependantsMask={CentreDependantsMask}"
         Return Await Me.GetModelListAsync(Of CentreModel)("Centre/GetCentreModelListByCentreID", APIPredicate).ConfigureAwait(False)
 	End Function
 
     Public Async Function GetCentreModelListByManagerAsync(Manager As Guid, CentreDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of CentreModel))
-        Dim APIPredicate As String = $"Manager={Manager}&CentreDependantsMask={CentreDependantsMask}		"
+        Dim APIPredicate As String = $"Manager={Manager}&CentreDependantsMask={CentreDependantsMask}"
         Return Await Me.GetModelListAsync(Of CentreModel)("Centre/GetCentreModelListByManager", APIPredicate).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCentreModelListByProspectusAsync(Prospectus As Guid, CentreDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of CentreModel))
-        Dim APIPredicate As String = $"Prospectus={Prospectus}&CentreDependantsMask={CentreDependantsMask}		"
+        Dim APIPredicate As String = $"Prospectus={Prospectus}&CentreDependantsMask={CentreDependantsMask}"
         Return Await Me.GetModelListAsync(Of CentreModel)("Centre/GetCentreModelListByProspectus", APIPredicate).ConfigureAwait(False)
     End Function
 
 	Public Async Function GetCentreModelListByContactNameContactIDAsync(ContactName As String, ContactID As Guid, CentreDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of CentreModel))
-		Dim APIPredicate As String = $"ContactName={ContactName}&ContactID={ContactID}&CentreDependantsMask={CentreDependantsMask}"
+		Dim APIPredicate As String = $"ContactName={Uri.EscapeDataString(If(ContactName, ""))}&ContactID={ContactID}&CentreDependantsMask={CentreDependantsMask}"
 		Return Await Me.GetModelListAsync(Of CentreModel)("Centre/GetCentreModelListByContactNameContactID", APIPredicate).ConfigureAwait(False)
 	End Function
 
