@@ -87,7 +87,7 @@ Public Class ConnectionManagerProxy
         Try
             ' A new HttpClient has no base address. A relative path would make SendAsync throw, so
             ' this call depends on APIConnector producing an absolute URI.
-            Dim _httpClient As New HttpClient
+            Using _httpClient As New HttpClient
             _APICall = APIConnector("ConnectionManager/RefreshAPICache" & options)
             Using hreqm As New HttpRequestMessage(HttpMethod.Get, _APICall)
                 Using _resultHM = Await _httpClient.SendAsync(hreqm).ConfigureAwait(False)
@@ -101,6 +101,7 @@ Public Class ConnectionManagerProxy
                         _return.ErrorContext = New Core.ErrorContext("Http Error " & _resultHM.StatusCode & " - " & _resultHM.StatusCode.ToString, "", "") With {.Message = errorMessage, .AdditionalInformation = _resultHM.RequestMessage.ToString, .MethodName = _APICall}
                     End If
                 End Using
+            End Using
             End Using
 
         Catch ex As Exception
@@ -119,8 +120,8 @@ Public Class ConnectionManagerProxy
         Dim _return As New Core.ServerReplyContext
         Dim _APICall = ""
         ' The output is 24-hour with milliseconds and no time zone or DateTimeKind. The ':' takes
-        ' the current culture's time separator. The space is escaped when the Uri is built.
-        Dim options = String.Format("?MaintenanceDateTime={0:yyyy-MM-dd HH:mm:ss.fff}", MaintenanceDateTime)
+        ' the invariant culture's time separator. The space is escaped when the Uri is built.
+        Dim options = String.Format(System.Globalization.CultureInfo.InvariantCulture, "?MaintenanceDateTime={0:yyyy-MM-dd HH:mm:ss.fff}", MaintenanceDateTime)
         Try
 
             Dim hc = Await GetHttpClient()
