@@ -76,9 +76,12 @@ Public Class ConsultationEventBookingProxy
 
         Dim sqliteSQL As List(Of String) = ConsultationEventBookingModel.GetCreateSQLite(UseMasterDatabase)
         For Each sql As String In sqliteSQL
-          ' Results of the create statements are not checked, so the reply stays successful even
-          ' if one of them fails.
-          LocalDatabase.ExecuteLocalSQL(sql, db.Connection)
+          Dim createResult As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, db.Connection)
+          If Not createResult.Success Then
+            response.Success = False
+            response.ErrorContext = createResult.ErrorContext
+            Return response
+          End If
         Next
 
         response.ReplyObject = False
@@ -131,17 +134,17 @@ Public Class ConsultationEventBookingProxy
   End Function
 
   Public Async Function GetConsultationEventBookingModelListByConsultationEventSessionAsync(ConsultationEventSession As Guid) As Task(Of ServerModelListReplyContext(Of ConsultationEventBookingModel))
-    Dim params As String = $"ConsultationEventSession={ConsultationEventSession}		"
+    Dim params As String = $"ConsultationEventSession={ConsultationEventSession}"
     Return Await GetModelListAsync(Of ConsultationEventBookingModel)("ConsultationEventBooking/GetConsultationEventBookingModelListByConsultationEventSession", params).ConfigureAwait(False)
   End Function
 
   Public Async Function GetConsultationEventBookingModelListByContactIDAsync(ContactID As Guid) As Task(Of ServerModelListReplyContext(Of ConsultationEventBookingModel))
-    Dim params As String = $"ContactID={ContactID}		"
+    Dim params As String = $"ContactID={ContactID}"
     Return Await GetModelListAsync(Of ConsultationEventBookingModel)("ConsultationEventBooking/GetConsultationEventBookingModelListByContactID", params).ConfigureAwait(False)
   End Function
 
   Public Async Function GetConsultationEventBookingModelListByTuitionApplicantAsync(TuitionApplicant As Guid) As Task(Of ServerModelListReplyContext(Of ConsultationEventBookingModel))
-    Dim params As String = $"TuitionApplicant={TuitionApplicant}		"
+    Dim params As String = $"TuitionApplicant={TuitionApplicant}"
     Return Await GetModelListAsync(Of ConsultationEventBookingModel)("ConsultationEventBooking/GetConsultationEventBookingModelListByTuitionApplicant", params).ConfigureAwait(False)
   End Function
 
@@ -281,7 +284,7 @@ Public Class ConsultationEventBookingProxy
                           cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                       Else
                           cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                          cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                          cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{model.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                       End If
 
                       Await cmdUpdate.ExecuteNonQueryAsync()
@@ -314,7 +317,7 @@ Public Class ConsultationEventBookingProxy
                           cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                           cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                       Else
-                          cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                          cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                           cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{model.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                       End If
 
@@ -324,7 +327,7 @@ Public Class ConsultationEventBookingProxy
                       response.Success = False
                       response.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                       response.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
-                      Exit For
+                      Return response
                     End Try
                   End If
 
@@ -336,11 +339,11 @@ Public Class ConsultationEventBookingProxy
                 ' This outer handler covers failures outside the per-command handlers. It
                 ' records the connection string rather than a command.
                 response.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
+                Return response
               End Try
 
-              ' An insert failure leaves the loop with Exit For and still reaches this commit,
-              ' so rows written for earlier models are kept. A select or update failure returns
-              ' before it, and the uncommitted transaction is rolled back when it is disposed.
+              ' A select, update or insert failure returns before this commit, and the
+              ' uncommitted transaction is rolled back when it is disposed.
               trans.Commit()
 
             End Using
