@@ -76,7 +76,13 @@ Public Class ConsultationEventProxy
 
                 Dim sql As List(Of String) = ConsultationEventModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each sqlStatement As String In sql
-                    LocalDatabase.ExecuteLocalSQL(sqlStatement, db.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sqlStatement, db.Connection)
+                    If createReply.Success = False Then
+                        reply.Success = False
+                        reply.ErrorContext = createReply.ErrorContext
+
+                        Return reply
+                    End If
                 Next
 
                 ' False tells the caller the table was just created or rebuilt and holds no
@@ -170,7 +176,7 @@ Public Class ConsultationEventProxy
     ''' <remarks></remarks>
     Public Async Function GetConsultationEventModelListByAcademicYearAsync(AcademicYear As Guid, ConsultationEventDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ConsultationEventModel))
 
-        Dim Parameters As String = $"AcademicYear={AcademicYear}&ConsultationEventDependantsMask={ConsultationEventDependantsMask}		"
+        Dim Parameters As String = $"AcademicYear={AcademicYear}&ConsultationEventDependantsMask={ConsultationEventDependantsMask}"
 
         Return Await GetModelListAsync(Of ConsultationEventModel)("ConsultationEvent/GetConsultationEventModelListByAcademicYear", Parameters).ConfigureAwait(False)
 
@@ -372,7 +378,7 @@ Public Class ConsultationEventProxy
                                     updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
 
                                 Await updateCmd.ExecuteNonQueryAsync
@@ -413,7 +419,7 @@ Public Class ConsultationEventProxy
                                     insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
 
@@ -423,10 +429,7 @@ Public Class ConsultationEventProxy
                                 reply.Success = False
                                 reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 reply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(insertCmd)
-                                ' Exit For leaves the loop and still falls through to Commit,
-                                ' so rows written before the failing insert are kept while the
-                                ' reply carries the error for this model.
-                                Exit For
+                                Return reply
                             End Try
 
                         End If
@@ -439,11 +442,9 @@ Public Class ConsultationEventProxy
                     ' Unexpected failures outside the per-command catches are documented with
                     ' the connection string instead of the SQL text.
                     reply.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
-
+                    Return reply
                 End Try
 
-                ' Commit runs after the outer catch as well, so anything written before an
-                ' unexpected exception is kept; the reply still reports the failure.
                 tran.Commit()
 
             End Using
