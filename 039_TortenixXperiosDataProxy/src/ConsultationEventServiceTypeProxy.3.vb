@@ -109,10 +109,7 @@ Partial Public Class ConsultationEventServiceTypeProxy
                                     oUpdateSqliteCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     oUpdateSqliteCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    ' The model's LastSyncDateTime is bound as it stands here,
-                                    ' while the insert path formats it first; the stored text can
-                                    ' therefore differ between updated and inserted rows.
-                                    oUpdateSqliteCommand.Parameters.AddWithValue("@LastSyncDateTime", oConsultationEventServiceTypeModel.LastSyncDateTime)
+                                    oUpdateSqliteCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", oConsultationEventServiceTypeModel.LastSyncDateTime))
                                 End If
                                 Await oUpdateSqliteCommand.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -163,10 +160,7 @@ Partial Public Class ConsultationEventServiceTypeProxy
                                     oInsertSqliteCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     oInsertSqliteCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    ' This value is bound as a DateTime rather than the formatted
-                                    ' string used in the update path, so the stored text follows
-                                    ' the provider's own date conversion.
-                                    oInsertSqliteCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    oInsertSqliteCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     oInsertSqliteCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", oConsultationEventServiceTypeModel.LastSyncDateTime))
                                 End If
 
@@ -175,11 +169,9 @@ Partial Public Class ConsultationEventServiceTypeProxy
                                 oServerReplyContext.Success = False
                                 oServerReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
                                 oServerReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(oInsertSqliteCommand)
-                                ' Unlike the select and update failures, this leaves the loop
-                                ' instead of returning. The commit below still runs, so rows
-                                ' written for models before this one are kept and the rest are
-                                ' skipped.
-                                Exit For
+                                ' As with a failed select or update, returning skips the commit
+                                ' and discards the whole batch.
+                                Return oServerReplyContext
                             End Try
                         End If
                     Next
@@ -187,9 +179,13 @@ Partial Public Class ConsultationEventServiceTypeProxy
                     oServerReplyContext.Success = False
                     oServerReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
                     oServerReplyContext.ErrorContext.AdditionalInformation = "Connection String : " + myConnection.Connection.ConnectionString
+                    Return oServerReplyContext
+                Finally
+                    oSelectSqliteCommand.Dispose()
+                    oUpdateSqliteCommand.Dispose()
+                    oInsertSqliteCommand.Dispose()
                 End Try
-                ' Reached after the loop ends, after an insert failure and after the outer catch,
-                ' so whatever the transaction holds at that point is saved.
+                ' Reached only after the loop ends, so the whole batch is saved.
                 oTransaction.Commit()
             End Using
         End Using
