@@ -82,7 +82,12 @@ Partial Public Class ConsultationEventSessionProxy
 
 				Dim SQL As List(Of String) = ConsultationEventSessionModel.GetCreateSQLite(Me.UseMasterDatabase)
 				For Each statement In SQL
-					LocalDatabase.ExecuteLocalSQL(statement, dc.Connection)
+					Dim CreateCR As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(statement, dc.Connection)
+					If CreateCR.Success = False Then
+						Reply.Success = False
+						Reply.ErrorContext = CreateCR.ErrorContext
+						Return Reply
+					End If
 				Next
 
 				Reply.ReplyObject = False 'Table was dropped and re-inserted
@@ -159,7 +164,7 @@ Partial Public Class ConsultationEventSessionProxy
 	''' <param name="ConsultationEvent">Filter by `ConsultationEventSessionModel.ConsultationEvent`</param>
 	''' <returns><see cref="ServerModelListReplyContext(Of ConsultationEventSessionModel)"/></returns>
 	Public Async Function GetConsultationEventSessionModelListByConsultationEventAsync(ConsultationEvent As Guid) As Task(Of ServerModelListReplyContext(Of ConsultationEventSessionModel))
-		Dim queryString As String = String.Format("ConsultationEvent={0}" & vbTab & vbTab, ConsultationEvent)
+		Dim queryString As String = String.Format("ConsultationEvent={0}", ConsultationEvent)
 		Return Await Me.GetModelListAsync(Of ConsultationEventSessionModel)("ConsultationEventSession/GetConsultationEventSessionModelListByConsultationEvent", queryString).ConfigureAwait(False)
 	End Function
 
@@ -169,7 +174,7 @@ Partial Public Class ConsultationEventSessionProxy
 	''' <param name="TeacherID">Filter by `ConsultationEventSessionModel.TeacherID`</param>
 	''' <returns><see cref="ServerModelListReplyContext(Of ConsultationEventSessionModel)"/></returns>
 	Public Async Function GetConsultationEventSessionModelListByTeacherIDAsync(TeacherID As Guid) As Task(Of ServerModelListReplyContext(Of ConsultationEventSessionModel))
-		Dim queryString As String = String.Format("TeacherID={0}" & vbTab & vbTab, TeacherID)
+		Dim queryString As String = String.Format("TeacherID={0}", TeacherID)
 		Return Await Me.GetModelListAsync(Of ConsultationEventSessionModel)("ConsultationEventSession/GetConsultationEventSessionModelListByTeacherID", queryString).ConfigureAwait(False)
 	End Function
 
@@ -339,7 +344,7 @@ Partial Public Class ConsultationEventSessionProxy
 									UpdateWithLastSyncDateTimeCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 								Else
 									UpdateWithLastSyncDateTimeCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-									UpdateWithLastSyncDateTimeCMD.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+									UpdateWithLastSyncDateTimeCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
 								End If
 								Await UpdateWithLastSyncDateTimeCMD.ExecuteNonQueryAsync
 							Catch ex As Exception
@@ -365,7 +370,7 @@ Partial Public Class ConsultationEventSessionProxy
 									InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 									InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 								Else
-									InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+									InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 									InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
 								End If
 								Await InsertCMD.ExecuteNonQueryAsync
@@ -373,7 +378,7 @@ Partial Public Class ConsultationEventSessionProxy
 								CR.Success = False
 								CR.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
 								CR.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCMD)
-								Exit For
+								Return CR
 							End Try
 						End If
 					Next
@@ -384,6 +389,7 @@ Partial Public Class ConsultationEventSessionProxy
 					' such as errors while iterating the list, and records the connection
 					' string as extra detail.
 					CR.ErrorContext.AdditionalInformation = "Connection String : " & dc.Connection.ConnectionString
+					Return CR
 				End Try
 				Trans.Commit()
 			End Using
