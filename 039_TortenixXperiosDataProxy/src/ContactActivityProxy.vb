@@ -60,19 +60,19 @@ Public Class ContactActivityProxy
   End Function
 
   Public Async Function GetContactActivityModelListByCampaignStageAsync(ByVal CampaignStage As Guid, ByVal ContactActivityDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ContactActivityModel))
-    Dim qs As String = $"CampaignStage={CampaignStage}&ContactActivityDependantsMask={ContactActivityDependantsMask}		"
+    Dim qs As String = $"CampaignStage={CampaignStage}&ContactActivityDependantsMask={ContactActivityDependantsMask}"
     Dim rtn As ServerModelListReplyContext(Of ContactActivityModel) = Await GetModelListAsync(Of ContactActivityModel)("ContactActivity/GetContactActivityModelListByCampaignStage", qs).ConfigureAwait(False)
     Return rtn
   End Function
 
   Public Async Function GetContactActivityModelListByUserIDAsync(ByVal UserID As Guid, ByVal ContactActivityDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ContactActivityModel))
-    Dim qs As String = $"UserID={UserID}&ContactActivityDependantsMask={ContactActivityDependantsMask}		"
+    Dim qs As String = $"UserID={UserID}&ContactActivityDependantsMask={ContactActivityDependantsMask}"
     Dim rtn As ServerModelListReplyContext(Of ContactActivityModel) = Await GetModelListAsync(Of ContactActivityModel)("ContactActivity/GetContactActivityModelListByUserID", qs).ConfigureAwait(False)
     Return rtn
   End Function
 
   Public Async Function GetContactActivityModelListByProviderMessageIDAsync(ByVal ProviderMessageID As String, ByVal ContactActivityDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ContactActivityModel))
-    Dim qs As String = $"ProviderMessageID={ProviderMessageID}&ContactActivityDependantsMask={ContactActivityDependantsMask}"
+    Dim qs As String = $"ProviderMessageID={Uri.EscapeDataString(If(ProviderMessageID, ""))}&ContactActivityDependantsMask={ContactActivityDependantsMask}"
     Dim rtn As ServerModelListReplyContext(Of ContactActivityModel) = Await GetModelListAsync(Of ContactActivityModel)("ContactActivity/GetContactActivityModelListByProviderMessageID", qs).ConfigureAwait(False)
     Return rtn
   End Function
