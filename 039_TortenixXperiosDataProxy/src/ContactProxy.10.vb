@@ -123,7 +123,7 @@ Partial Public Class ContactProxy
 	End Function
 
 	Public Async Function ProcessNewPartnerExistingOrganisationAsync(PartnerID As Guid, ZendevioID As Guid, FirstName As String, LastName As String, Email As String) As Task(Of ServerModelListReplyContext(Of Contact_ProcessNewPartnerExistingOrganisationModel))
-		Dim ReqStr = $"PartnerID={PartnerID}&ZendevioID={ZendevioID}&FirstName={FirstName}&LastName={LastName}&Email={Email}"
+		Dim ReqStr = $"PartnerID={PartnerID}&ZendevioID={ZendevioID}&FirstName={Uri.EscapeDataString(If(FirstName, ""))}&LastName={Uri.EscapeDataString(If(LastName, ""))}&Email={Uri.EscapeDataString(If(Email, ""))}"
 		Return Await Me.GetModelListAsync(Of Contact_ProcessNewPartnerExistingOrganisationModel)("Contact/ProcessNewPartnerExistingOrganisation", ReqStr).ConfigureAwait(False)
 	End Function
 
