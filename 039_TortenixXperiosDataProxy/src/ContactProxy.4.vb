@@ -43,7 +43,7 @@ Partial Public Class ContactProxy
     End Function
 
     Public Async Function GetContactModelListByBusinessTypeAsync(ByVal BusinessType As System.Guid) As Threading.Tasks.Task(Of ServerModelListReplyContext(Of ContactModel))
-        Dim urlParameters = String.Format("BusinessType={0}" & vbTab & vbTab, BusinessType)
+        Dim urlParameters = String.Format("BusinessType={0}", BusinessType)
         Dim ret = Await Me.GetModelListAsync(Of ContactModel)("Contact/GetContactModelListByBusinessType", urlParameters).ConfigureAwait(False)
         Return ret
     End Function
