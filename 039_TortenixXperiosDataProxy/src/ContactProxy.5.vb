@@ -17,7 +17,7 @@ Partial Public Class ContactProxy
             Dim reply As ServerModelListReplyContext(Of ContactModel)
             ' The key names here must match the server function's parameter names. A Guid
             ' formats in its hyphenated 36-character form.
-            Dim argstr As String = String.Format("ContactName={0}&ContactID={1}",ContactName,ContactID)
+            Dim argstr As String = String.Format("ContactName={0}&ContactID={1}",Uri.EscapeDataString(If(ContactName, String.Empty)),ContactID)
             '? Run the Server Function
             reply = (Await GetModelListAsync(Of ContactModel)("Contact/GetContactModelListByContactNameContactID", argstr).ConfigureAwait(False))
             '? Send back the retrieved data
@@ -34,7 +34,7 @@ Partial Public Class ContactProxy
         ''' </summary>
         Public Async Function GetContactModelListByLastNameContactIDAsync(ByVal LastName As String, ByVal ContactID as Guid) As Task(Of ServerModelListReplyContext(Of ContactModel))
             Dim reply As ServerModelListReplyContext(Of ContactModel)
-            Dim argstr As String = String.Format("LastName={0}&ContactID={1}",LastName,ContactID)
+            Dim argstr As String = String.Format("LastName={0}&ContactID={1}",Uri.EscapeDataString(If(LastName, String.Empty)),ContactID)
             '? Run the Server Function
             reply = (Await GetModelListAsync(Of ContactModel)("Contact/GetContactModelListByLastNameContactID", argstr).ConfigureAwait(False))
             '? Send back the retrieved data
@@ -49,7 +49,7 @@ Partial Public Class ContactProxy
             Dim reply As ServerModelListReplyContext(Of ContactModel)
             ' A Nothing PostCode formats as an empty string, so "PostCode=" is still sent
             ' rather than the argument being left out.
-            Dim argstr As String = String.Format("PostCode={0}",PostCode)
+            Dim argstr As String = String.Format("PostCode={0}",Uri.EscapeDataString(If(PostCode, String.Empty)))
             '? Run the Server Function
             reply = (Await GetModelListAsync(Of ContactModel)("Contact/GetContactModelListByPostCode", argstr).ConfigureAwait(False))
             '? Send back the retrieved data
@@ -77,7 +77,7 @@ Partial Public Class ContactProxy
 
         Public Async Function GetContactModelListByTownAsync(ByVal Town As String) As Task(Of ServerModelListReplyContext(Of ContactModel))
             Dim reply As ServerModelListReplyContext(Of ContactModel)
-            Dim argstr As String = String.Format("Town={0}",Town)
+            Dim argstr As String = String.Format("Town={0}",Uri.EscapeDataString(If(Town, String.Empty)))
             '? Run the Server Function
             reply = (Await GetModelListAsync(Of ContactModel)("Contact/GetContactModelListByTown", argstr).ConfigureAwait(False))
             '? Send back the retrieved data
@@ -93,7 +93,7 @@ Partial Public Class ContactProxy
         ''' </summary>
         Public Async Function GetContactModelListByEmailAsync(ByVal Email As String) As Task(Of ServerModelListReplyContext(Of ContactModel))
             Dim reply As ServerModelListReplyContext(Of ContactModel)
-            Dim argstr As String = String.Format("Email={0}",Email)
+            Dim argstr As String = String.Format("Email={0}",Uri.EscapeDataString(If(Email, String.Empty)))
             '? Run the Server Function
             reply = (Await GetModelListAsync(Of ContactModel)("Contact/GetContactModelListByEmail", argstr).ConfigureAwait(False))
             '? Send back the retrieved data
@@ -110,7 +110,7 @@ Partial Public Class ContactProxy
         ''' </summary>
         Public Async Function GetContactModelListByWorkEmailAsync(ByVal WorkEmail As String) As Task(Of ServerModelListReplyContext(Of ContactModel))
             Dim reply As ServerModelListReplyContext(Of ContactModel)
-            Dim argstr As String = String.Format("WorkEmail={0}",WorkEmail)
+            Dim argstr As String = String.Format("WorkEmail={0}",Uri.EscapeDataString(If(WorkEmail, String.Empty)))
             '? Run the Server Function
             reply = (Await GetModelListAsync(Of ContactModel)("Contact/GetContactModelListByWorkEmail", argstr).ConfigureAwait(False))
             '? Send back the retrieved data
