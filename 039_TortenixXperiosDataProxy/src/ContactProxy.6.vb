@@ -7,7 +7,7 @@ Partial Public Class ContactProxy
 
     Public Async Function GetContactModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmailAsync(Individual As Boolean, ContactName As String, FirstName As String, LastName As String, Email As String, FinanceEmail As String) As Task(Of ServerModelListReplyContext(Of ContactModel))
         ' The Boolean is formatted as "True" or "False".
-        Dim Arguments As String = String.Format("Individual={0}&ContactName={1}&FirstName={2}&LastName={3}&Email={4}&FinanceEmail={5}", Individual, ContactName, FirstName, LastName, Email, FinanceEmail)
+        Dim Arguments As String = String.Format("Individual={0}&ContactName={1}&FirstName={2}&LastName={3}&Email={4}&FinanceEmail={5}", Individual, System.Uri.EscapeDataString(If(ContactName, String.Empty)), System.Uri.EscapeDataString(If(FirstName, String.Empty)), System.Uri.EscapeDataString(If(LastName, String.Empty)), System.Uri.EscapeDataString(If(Email, String.Empty)), System.Uri.EscapeDataString(If(FinanceEmail, String.Empty)))
         Dim Reply As ServerModelListReplyContext(Of ContactModel) = Await Me.GetModelListAsync(Of ContactModel)("Contact/GetContactModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmail", Arguments).ConfigureAwait(False)
         Return Reply
     End Function
@@ -57,7 +57,7 @@ Partial Public Class ContactProxy
 
     Public Async Function UpdateContactToSyncAsync(RecordInSync As Boolean, ContactModel As ContactModel) As Task(Of ServerReplyContext)
         ' A single record goes through the list version as a one-item list.
-        Dim Reply As ServerReplyContext = Await Me.UpdateContactListToSyncAsync(RecordInSync, New List(Of ContactModel) From {ContactModel})
+        Dim Reply As ServerReplyContext = Await Me.UpdateContactListToSyncAsync(RecordInSync, New List(Of ContactModel) From {ContactModel}).ConfigureAwait(False)
         Return Reply
     End Function
 
