@@ -140,7 +140,7 @@ Partial Public Class ContactProxy
                                     spInsertUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     spInsertUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    spInsertUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", ContactModel.LastSyncDateTime)
+                                    spInsertUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{ContactModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await spInsertUpdateCommand.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -211,7 +211,7 @@ Partial Public Class ContactProxy
                                     spInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     spInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    spInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    spInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     spInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{ContactModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await spInsertCommand.ExecuteNonQueryAsync()
@@ -219,10 +219,9 @@ Partial Public Class ContactProxy
                                 npReply.Success = False
                                 npReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 npReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(spInsertCommand)
-                                ' Exit For leaves the loop but stays inside the transaction block,
-                                ' so control still reaches the Commit below. Rows written before
-                                ' this record are therefore committed.
-                                Exit For
+                                ' As with the other failures, this return skips Commit, so the
+                                ' whole batch is rolled back.
+                                Return npReply
                             End Try
                         End If
                     Next
@@ -230,9 +229,9 @@ Partial Public Class ContactProxy
                     npReply.Success = False
                     npReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     npReply.ErrorContext.AdditionalInformation = "Connection String : " & tmpConn.Connection.ConnectionString
+                    Return npReply
                 End Try
-                ' Reached when the loop completes, after an insert failure, and after the outer
-                ' catch. In each of those cases the rows already written are committed. An empty
+                ' Reached when the loop completes, and the rows written are committed. An empty
                 ' list also gets here, committing nothing and returning the reply untouched.
                 stmTransaction.Commit()
             End Using
