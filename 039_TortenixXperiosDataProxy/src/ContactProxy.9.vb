@@ -33,9 +33,9 @@ Partial Public Class ContactProxy
     End Function
 
     Public Async Function FindExistingContactsAsync(FirstName As String, LastName As String, AddressLine1 As String, LandLine1 As String, Mobile1 As String, Title As String, Email As String) As Task(Of ServerModelListReplyContext(Of Contact_FindExistingContactsModel))
-        ' String.Format writes a Nothing argument as an empty string, so all seven keys are
+        ' Each value is URL-encoded and a Nothing value becomes an empty string, so all seven keys are
         ' always sent, even when a value is missing.
-        Dim Body As String = String.Format("FirstName={0}&LastName={1}&AddressLine1={2}&LandLine1={3}&Mobile1={4}&Title={5}&Email={6}", FirstName, LastName, AddressLine1, LandLine1, Mobile1, Title, Email)
+        Dim Body As String = String.Format("FirstName={0}&LastName={1}&AddressLine1={2}&LandLine1={3}&Mobile1={4}&Title={5}&Email={6}", Uri.EscapeDataString(If(FirstName, "")), Uri.EscapeDataString(If(LastName, "")), Uri.EscapeDataString(If(AddressLine1, "")), Uri.EscapeDataString(If(LandLine1, "")), Uri.EscapeDataString(If(Mobile1, "")), Uri.EscapeDataString(If(Title, "")), Uri.EscapeDataString(If(Email, "")))
 
         ' ConfigureAwait(False) lets the rest of this method run without returning to the
         ' caller's context.
