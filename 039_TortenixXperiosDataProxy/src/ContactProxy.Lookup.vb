@@ -137,7 +137,7 @@ Partial Public Class ContactProxy
 	'--------------------------------------------------------------------------------------------------------------------
 	Public async function FindOrganisationsAsync(ContactName as string, Town as string, BusinessType as Guid, Longitude as single, Latitude as Single, RadiusInKm as single) as task(of Servermodellistreplycontext(of Contact_FindOrganisationsModel))
 		dim Params as string
-		Params = String.Format("ContactName={0}&Town={1}&BusinessType={2}&Longitude={3}&Latitude={4}&RadiusInKm={5}", ContactName, Town, BusinessType, Longitude, Latitude, RadiusInKm)
+		Params = String.Format("ContactName={0}&Town={1}&BusinessType={2}&Longitude={3}&Latitude={4}&RadiusInKm={5}", Uri.EscapeDataString(If(ContactName, "")), Uri.EscapeDataString(If(Town, "")), BusinessType, Longitude, Latitude, RadiusInKm)
 		dim reply as servermodellistreplycontext(of Contact_FindOrganisationsModel) = await GetModelListAsync(of Contact_FindOrganisationsModel)("Contact/FindOrganisations", Params).ConfigureAwait(false)
 		Return reply
 	End function
