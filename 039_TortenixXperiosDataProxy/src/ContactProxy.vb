@@ -72,7 +72,12 @@ Partial Public Class ContactProxy
                 Dim SQL = Models.ContactModel.GetCreateSQLite(Me.UseMasterDatabase)
                 ' The create script is a list of statements, run in the order given.
                 For Each SQLCmd In SQL
-                    LocalDatabase.ExecuteLocalSQL(SQLCmd, dbc.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(SQLCmd, dbc.Connection)
+                    If Not createReply.Success Then
+                        res.Success = False
+                        res.ErrorContext = createReply.ErrorContext
+                        Return res
+                    End If
                 Next
                 res.ReplyObject = False
             End If
@@ -193,8 +198,8 @@ Partial Public Class ContactProxy
 			ifnull(tblDebtor.AccountNo,'') AccountNo,
 			ifnull(tblCustomer.CustomerNo,0) CustomerNo,
 			tblSchool.Area as SchoolArea,
-			tblSchool.Area as CentreArea,
-			tblSchool.Area as TeacherArea,
+			tblCentre.Area as CentreArea,
+			tblTeacher.Area as TeacherArea,
 			(
 			Select PSC.ContactName
 			From tblPupilSchool ps
@@ -229,7 +234,7 @@ Partial Public Class ContactProxy
     Public Async Function ActivityJournalAsync(LinkID As Guid, ContactID As Guid, FromDate As DateTime, ToDate As DateTime, ContactActivityType As Integer, Status As String, Offset As Integer, Take As Integer) As Task(Of ServerModelListReplyContext(Of Contact_ActivityJournalModel))
         ' Both dates are sent as UTC with quoted separators, so the text keeps the same shape
         ' whatever the current culture. They end in milliseconds and Z.
-        Dim data = $"LinkID={LinkID}&ContactID={ContactID}&FromDate={FromDate.ToUniversalTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}&ToDate={ToDate.ToUniversalTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}&ContactActivityType={ContactActivityType}&Status={Status}&Offset={Offset}&Take={Take}"
+        Dim data = $"LinkID={LinkID}&ContactID={ContactID}&FromDate={FromDate.ToUniversalTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}&ToDate={ToDate.ToUniversalTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}&ContactActivityType={ContactActivityType}&Status={Uri.EscapeDataString(If(Status, ""))}&Offset={Offset}&Take={Take}"
         ' ConfigureAwait(False) lets the continuation run without returning to the caller's
         ' synchronization context.
         Return Await GetModelListAsync(Of Contact_ActivityJournalModel)("Contact/ActivityJournal", data).ConfigureAwait(False)
@@ -239,7 +244,7 @@ Partial Public Class ContactProxy
 #Region "SelectByFirstLastNameNoZendevioID"
     Public Async Function SelectByFirstLastNameNoZendevioIDAsync(FirstName As String, LastName As String, IncludeArchived As Boolean) As Task(Of ServerModelListReplyContext(Of Contact_SelectByFirstLastNameNoZendevioIDModel))
         ' IncludeArchived is sent as its Boolean text, True or False.
-        Dim data = $"FirstName={FirstName}&LastName={LastName}&IncludeArchived={IncludeArchived}"
+        Dim data = $"FirstName={Uri.EscapeDataString(If(FirstName, ""))}&LastName={Uri.EscapeDataString(If(LastName, ""))}&IncludeArchived={IncludeArchived}"
         Return Await GetModelListAsync(Of Contact_SelectByFirstLastNameNoZendevioIDModel)("Contact/SelectByFirstLastNameNoZendevioID", data).ConfigureAwait(False)
     End Function
 #End Region
