@@ -57,7 +57,12 @@ Public Class CreditReasonProxy
         End If
         Dim createScript As List(Of String) = CreditReasonModel.GetCreateSQLite(UseMasterDatabase)
         For Each cmdTxt As String In createScript
-          LocalDatabase.ExecuteLocalSQL(cmdTxt, lDb.Connection)
+          Dim rc As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(cmdTxt, lDb.Connection)
+          If rc.Success = False Then
+            r.Success = False
+            r.ErrorContext = rc.ErrorContext
+            Return r
+          End If
         Next
         ' False tells the caller that the table was just created, not found already valid.
         r.ReplyObject = False
@@ -145,7 +150,7 @@ Public Class CreditReasonProxy
                         cmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now()))
                       Else
                         cmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now()))
-                        cmd.Parameters.AddWithValue("@LastSyncDateTime", creditItem.LastSyncDateTime)
+                        cmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", creditItem.LastSyncDateTime))
                       End If
                       Await cmd.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -164,7 +169,7 @@ Public Class CreditReasonProxy
                         cmdIns.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         cmdIns.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now()))
                       Else
-                        cmdIns.Parameters.AddWithValue("@ModifiedDateTime", Date.Now())
+                        cmdIns.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now()))
                         cmdIns.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", creditItem.LastSyncDateTime))
                       End If
                       Await cmdIns.ExecuteNonQueryAsync
@@ -172,7 +177,7 @@ Public Class CreditReasonProxy
                       oResult.Success = False
                       oResult.ErrorContext = GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString)
                       oResult.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(cmdIns)
-                      Exit For
+                      Return oResult
                     End Try
                   End If
                 Next
@@ -180,6 +185,7 @@ Public Class CreditReasonProxy
                 oResult.Success = False
                 oResult.ErrorContext = GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString)
                 oResult.ErrorContext.AdditionalInformation = "Connection String : " & lDB.Connection.ConnectionString
+                Return oResult
               End Try
               tn.Commit()
             End Using
