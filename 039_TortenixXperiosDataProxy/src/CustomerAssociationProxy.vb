@@ -73,7 +73,12 @@ Public Class CustomerAssociationProxy
                     End If
                 End If
                 For Each itm As String In CustomerAssociationModel.GetCreateSQLite(UseMasterDatabase)
-                    LocalDatabase.ExecuteLocalSQL(itm, dbcon.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(itm, dbcon.Connection)
+                    If Not createReply.Success Then
+                        reply.Success = False
+                        reply.ErrorContext = createReply.ErrorContext
+                        Return reply
+                    End If
                 Next
                 ' A ReplyObject of False tells the caller the table was just created and holds
                 ' no rows. True means the existing table was kept.
@@ -167,7 +172,7 @@ Public Class CustomerAssociationProxy
 
         Using dbCon As New DatabaseConnection
             ' Passing True starts a deferred transaction, so no lock is taken until the first
-            ' statement runs. If a select or update fails, the method returns inside these
+            ' statement runs. If a select, update or insert fails, the method returns inside these
             ' Using blocks and Commit is skipped. Disposing the transaction then rolls back
             ' every row written by this call.
             Using sqlTransaction As SqliteTransaction = dbCon.Connection.BeginTransaction(True)
@@ -231,7 +236,7 @@ Public Class CustomerAssociationProxy
                                                 updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now()))
                                             Else
                                                 updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now()))
-                                                updateCmd.Parameters.AddWithValue("@LastSyncDateTime", CustomerAssociation.LastSyncDateTime)
+                                                updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", CustomerAssociation.LastSyncDateTime))
                                             End If
                                             Await updateCmd.ExecuteNonQueryAsync
                                         Catch ex As Exception
@@ -250,7 +255,7 @@ Public Class CustomerAssociationProxy
                                                 insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now()))
                                             Else
-                                                insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now())
+                                                insertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now()))
                                                 insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", CustomerAssociation.LastSyncDateTime))
                                             End If
                                             Await insertCmd.ExecuteNonQueryAsync
@@ -258,10 +263,7 @@ Public Class CustomerAssociationProxy
                                             reply.Success = False
                                             reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCmd)
-                                            ' An insert failure leaves the loop with Exit For
-                                            ' instead of returning. Rows written before it are
-                                            ' therefore still committed at the end.
-                                            Exit For
+                                            Return reply
                                         End Try
                                     End If
 
@@ -270,6 +272,7 @@ Public Class CustomerAssociationProxy
                                 reply.Success = False
                                 reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 reply.ErrorContext.AdditionalInformation = "Connection String : " & dbCon.Connection.ConnectionString
+                                Return reply
                             End Try
                         End Using
                     End Using
@@ -476,7 +479,7 @@ Public Class CustomerAssociationProxy
     End Function
 
     Public Async Function GetCustomerAssociationModelListByCustomerIDAsync(CustomerID As Guid) As Task(Of ServerModelListReplyContext(Of CustomerAssociationModel))
-        Dim UrlParams As String = $"CustomerID={CustomerID}{vbTab}{vbTab}"
+        Dim UrlParams As String = $"CustomerID={CustomerID}"
         Dim reply = Await GetModelListAsync(Of CustomerAssociationModel)("CustomerAssociation/GetCustomerAssociationModelListByCustomerID", UrlParams).ConfigureAwait(False)
         Return reply
     End Function
