@@ -11,9 +11,8 @@ Partial Public Class CustomerProxy
     Implements ICustomerProxy
 #Region "GetCustomerByWorkEmail"
     Public Async Function GetCustomerModelListByWorkEmailAsync(WorkEmail As String) As Task(Of ServerModelListReplyContext(Of CustomerModel))
-        ' The request string takes the form "WorkEmail=value", with the address inserted as
-        ' given.
-        Dim ReqStr = String.Format("WorkEmail={0}", WorkEmail)
+        ' The request string takes the form "WorkEmail=value", with the address URL-encoded.
+        Dim ReqStr = String.Format("WorkEmail={0}", System.Uri.EscapeDataString(If(WorkEmail, String.Empty)))
         Return Await GetModelListAsync(Of CustomerModel)("Customer/GetCustomerModelListByWorkEmail", ReqStr).ConfigureAwait(False)
     End Function
 #End Region
@@ -22,7 +21,7 @@ Partial Public Class CustomerProxy
     Public Async Function GetCustomerModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmailAsync(Individual As Boolean, ContactName As String, FirstName As String, LastName As String, Email As String, FinanceEmail As String) As Task(Of ServerModelListReplyContext(Of CustomerModel))
         ' Individual is written by String.Format as "True" or "False", so the string reads
         ' like "Individual=True&ContactName=...&FinanceEmail=...".
-        Dim ReqStr = String.Format("Individual={0}&ContactName={1}&FirstName={2}&LastName={3}&Email={4}&FinanceEmail={5}", Individual, ContactName, FirstName, LastName, Email, FinanceEmail)
+        Dim ReqStr = String.Format("Individual={0}&ContactName={1}&FirstName={2}&LastName={3}&Email={4}&FinanceEmail={5}", Individual, System.Uri.EscapeDataString(If(ContactName, String.Empty)), System.Uri.EscapeDataString(If(FirstName, String.Empty)), System.Uri.EscapeDataString(If(LastName, String.Empty)), System.Uri.EscapeDataString(If(Email, String.Empty)), System.Uri.EscapeDataString(If(FinanceEmail, String.Empty)))
         Return Await GetModelListAsync(Of CustomerModel)("Customer/GetCustomerModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmail", ReqStr).ConfigureAwait(False)
     End Function
 #End Region
@@ -68,7 +67,7 @@ Partial Public Class CustomerProxy
 #Region "UpdateCustomerToSync"
     Public Async Function UpdateCustomerToSyncAsync(RecordInSync As Boolean, CustomerModel As CustomerModel) As Task(Of ServerReplyContext)
         ' A single model is wrapped in a one-item list so that the list method handles it.
-        Return Await UpdateCustomerListToSyncAsync(RecordInSync, New List(Of CustomerModel) From {CustomerModel})
+        Return Await UpdateCustomerListToSyncAsync(RecordInSync, New List(Of CustomerModel) From {CustomerModel}).ConfigureAwait(False)
     End Function
 #End Region
 End Class
