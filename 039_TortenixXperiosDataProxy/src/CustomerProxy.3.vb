@@ -133,7 +133,7 @@ Partial Public Class CustomerProxy
                                     ' written back unchanged, so the last sync time does not
                                     ' move forward.
                                     _UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", System.DateTime.Now))
-                                    _UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", _CustomerRecord.LastSyncDateTime)
+                                    _UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", _CustomerRecord.LastSyncDateTime))
                                 End If
                                 ' Each update must be executed before the next record's
                                 ' parameters are cleared, because the command object is
@@ -197,7 +197,7 @@ Partial Public Class CustomerProxy
                                     ' paths write comparable LastSyncDateTime values.
                                     _InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now()))
                                 Else
-                                    _InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now())
+                                    _InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now()))
                                     _InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", _CustomerRecord.LastSyncDateTime))
                                 End If
                                 Await _InsertCommand.ExecuteNonQueryAsync()
@@ -205,7 +205,7 @@ Partial Public Class CustomerProxy
                                 _Result.Success = False
                                 _Result.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                 _Result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(_InsertCommand)
-                                Exit For
+                                Return _Result
                             End Try
                         End If
                     Next
@@ -217,6 +217,7 @@ Partial Public Class CustomerProxy
                     ' The connection string is recorded here, not a command, because no single
                     ' command is known to have failed at this point.
                     _Result.ErrorContext.AdditionalInformation = "Connection String : " & _Connection.Connection.ConnectionString
+                    Return _Result
                 End Try
                 ' The writes of this call become permanent only here.
                 _Transaction.Commit()
