@@ -128,7 +128,7 @@ Partial Public Class DLAdjustmentProxy
                                     updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", rec.LastSyncDateTime)
+                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", rec.LastSyncDateTime))
                                 End If
                                 Await updateCmd.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -191,7 +191,7 @@ Partial Public Class DLAdjustmentProxy
                                     insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", rec.LastSyncDateTime))
                                 End If
                                 Await insertCmd.ExecuteNonQueryAsync
@@ -199,11 +199,9 @@ Partial Public Class DLAdjustmentProxy
                                 res.Success = False
                                 res.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 res.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCmd)
-                                ' This failure leaves the loop with Exit For instead of returning.
-                                ' The Commit below therefore still runs: rows written before the
-                                ' failing record are kept, later records are not attempted, and
-                                ' Success is False.
-                                Exit For
+                                ' As with a failed lookup or update, this return skips Commit, so
+                                ' the whole batch is rolled back.
+                                Return res
                             End Try
                         End If
                     Next
@@ -213,9 +211,10 @@ Partial Public Class DLAdjustmentProxy
                     ' The connection string goes into the error details here, where the other
                     ' failures document the failing command instead.
                     res.ErrorContext.AdditionalInformation = "Connection String : " & parentdb.Connection.ConnectionString
+                    Return res
                 End Try
-                ' Commit is reached on a full run, after an insert failure, and after the outer
-                ' catch. Only the select and update failures return before this line.
+                ' Commit is reached only on a full run. The select, update and insert failures
+                ' and the outer catch return before this line.
                 transaction.Commit()
             End Using
         End Using
