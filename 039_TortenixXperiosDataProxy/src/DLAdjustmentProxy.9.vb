@@ -34,7 +34,8 @@ Partial Public Class DLAdjustmentProxy
 #Region " Authorise API "
     Public Async Function SelectAuthoriseTaskCountAsync() As Task(Of ServerObjectReplyContext(Of Integer))
         Dim reply As New ServerObjectReplyContext(Of Integer)
-        Dim strSQL As String = "Select Count(*)	from tblDLAdjustment 	where tblDLAdjustment.Status='P'"
+        Dim workingTable = If(UseMasterDatabase, "tblDLAdjustmentMaster", "tblDLAdjustment")
+        Dim strSQL As String = $"Select Count(*)	from {workingTable} 	where {workingTable}.Status='P' and {workingTable}.RecordDeleted = 0"
         Try
             Using dbx As New DatabaseConnection
                 Using cmd As New SqliteCommand(strSQL, dbx.Connection)
@@ -55,10 +56,11 @@ Partial Public Class DLAdjustmentProxy
                 End Using
             End Using
         Catch ex As Exception
-
+            reply.Success = False
+            reply.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod().ToString())
         End Try
         ' Reached only when opening the connection or building the command throws; the reply then
-        ' goes back as first constructed, with no error context.
+        ' goes back marked as failed, with the error context.
         Return reply
     End Function
 
