@@ -150,7 +150,7 @@ Partial Public Class DLInvoiceLineProxy
 								Else
 
 									UpdateSqlCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-									UpdateSqlCmd.Parameters.AddWithValue("@LastSyncDateTime", DirectCast(object_dlinvoiceline, BaseModel).LastSyncDateTime)
+									UpdateSqlCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DirectCast(object_dlinvoiceline, BaseModel).LastSyncDateTime))
 
 								End If
 
@@ -214,7 +214,7 @@ Partial Public Class DLInvoiceLineProxy
 
 								Else
 
-									InsertSqlCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+									InsertSqlCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 									InsertSqlCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DirectCast(object_dlinvoiceline, BaseModel).LastSyncDateTime))
 
 								End If
@@ -226,7 +226,7 @@ Partial Public Class DLInvoiceLineProxy
 								returnContext.Success = False
 								returnContext.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodInfo.GetCurrentMethod.ToString)
 								returnContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertSqlCmd)
-								Exit For
+								Return returnContext
 
 							End Try
 
@@ -239,6 +239,7 @@ Partial Public Class DLInvoiceLineProxy
 					returnContext.Success = False
 					returnContext.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodInfo.GetCurrentMethod.ToString)
 					returnContext.ErrorContext.AdditionalInformation = String.Concat("Connection String : ", xeriosDatabaseConnection.Connection.ConnectionString)
+					Return returnContext
 
 				End Try
 
