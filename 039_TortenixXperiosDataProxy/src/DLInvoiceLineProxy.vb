@@ -88,21 +88,20 @@ Partial Public Class DLInvoiceLineProxy
     End Function
 
     Public Async Function GetDLInvoiceLineModelListByTransIDAsync(TransID As Guid) As Task(Of ServerModelListReplyContext(Of DLInvoiceLineModel))
-        ' All four fetchers send "Name=value" followed by two tab characters; keep this shape when
-        ' adding one.
-        Dim sParams As String = String.Format("TransID={0}" + vbTab + vbTab, TransID)
+        ' All four fetchers send "Name=value"; keep this shape when adding one.
+        Dim sParams As String = String.Format("TransID={0}", TransID)
         Return Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByTransID", sParams).ConfigureAwait(False)
     End Function
     Public Async Function GetDLInvoiceLineModelListByLedgerCodeAsync(LedgerCode As Guid) As Task(Of ServerModelListReplyContext(Of DLInvoiceLineModel))
-        Dim sParams As String = String.Format("LedgerCode={0}" + vbTab + vbTab, LedgerCode)
+        Dim sParams As String = String.Format("LedgerCode={0}", LedgerCode)
         Return Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByLedgerCode", sParams).ConfigureAwait(False)
     End Function
     Public Async Function GetDLInvoiceLineModelListByPupilIDAsync(PupilID As Guid) As Task(Of ServerModelListReplyContext(Of DLInvoiceLineModel))
-        Dim sParams As String = String.Format("PupilID={0}" + vbTab + vbTab, PupilID)
+        Dim sParams As String = String.Format("PupilID={0}", PupilID)
         Return Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByPupilID", sParams).ConfigureAwait(False)
     End Function
     Public Async Function GetDLInvoiceLineModelListByRemissionAsync(Remission As Guid) As Task(Of ServerModelListReplyContext(Of DLInvoiceLineModel))
-        Dim sParams As String = String.Format("Remission={0}" + vbTab + vbTab, Remission)
+        Dim sParams As String = String.Format("Remission={0}", Remission)
         Return Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByRemission", sParams).ConfigureAwait(False)
     End Function
 
