@@ -17,7 +17,7 @@ Partial Public Class DLInvoiceProxy
 
                 ' String.Format writes a Guid in its default form of 36 hex digits and hyphens,
                 ' which needs no URL escaping.
-                paramList = String.Format("Debtor={0}&DLInvoiceDependantsMask={1}		", Debtor, DLInvoiceDependantsMask )
+                paramList = String.Format("Debtor={0}&DLInvoiceDependantsMask={1}", Debtor, DLInvoiceDependantsMask )
 
                 Dim listObject As ServerModelListReplyContext(Of Tortenix.Xperios.Models.DLInvoiceModel)
         ' ConfigureAwait(False) lets the rest of this method resume on a thread-pool thread
@@ -32,7 +32,7 @@ Partial Public Class DLInvoiceProxy
     Public Async Function GetDLInvoiceModelListByPaymentScheduleAsync(ByVal PaymentSchedule As System.Guid ,ByVal DLInvoiceDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of Tortenix.Xperios.Models.DLInvoiceModel))
                 Dim paramList As String
 
-                paramList = String.Format("PaymentSchedule={0}&DLInvoiceDependantsMask={1}		", PaymentSchedule, DLInvoiceDependantsMask )
+                paramList = String.Format("PaymentSchedule={0}&DLInvoiceDependantsMask={1}", PaymentSchedule, DLInvoiceDependantsMask )
 
                 Dim listObject As ServerModelListReplyContext(Of Tortenix.Xperios.Models.DLInvoiceModel)
         listObject = Await GetModelListAsync(Of Tortenix.Xperios.Models.DLInvoiceModel)("DLInvoice/GetDLInvoiceModelListByPaymentSchedule", paramList).ConfigureAwait(False)
@@ -43,7 +43,7 @@ Partial Public Class DLInvoiceProxy
     Public Async Function GetDLInvoiceModelListByCreatedByAsync(ByVal CreatedBy As System.Guid ,ByVal DLInvoiceDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of Tortenix.Xperios.Models.DLInvoiceModel))
                 Dim paramList As String
 
-                paramList = String.Format("CreatedBy={0}&DLInvoiceDependantsMask={1}		", CreatedBy, DLInvoiceDependantsMask )
+                paramList = String.Format("CreatedBy={0}&DLInvoiceDependantsMask={1}", CreatedBy, DLInvoiceDependantsMask )
 
                 Dim listObject As ServerModelListReplyContext(Of Tortenix.Xperios.Models.DLInvoiceModel)
         listObject = Await GetModelListAsync(Of Tortenix.Xperios.Models.DLInvoiceModel)("DLInvoice/GetDLInvoiceModelListByCreatedBy", paramList).ConfigureAwait(False)
@@ -65,7 +65,7 @@ Partial Public Class DLInvoiceProxy
     Public Async Function GetDLInvoiceModelListByStatusAsync(ByVal Status As String ,ByVal DLInvoiceDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of Tortenix.Xperios.Models.DLInvoiceModel))
                 Dim paramList As String
 
-                paramList = String.Format("Status={0}&DLInvoiceDependantsMask={1}", Status, DLInvoiceDependantsMask )
+                paramList = String.Format("Status={0}&DLInvoiceDependantsMask={1}", System.Uri.EscapeDataString(If(Status, String.Empty)), DLInvoiceDependantsMask )
 
                 Dim listObject As ServerModelListReplyContext(Of Tortenix.Xperios.Models.DLInvoiceModel)
         listObject = Await GetModelListAsync(Of Tortenix.Xperios.Models.DLInvoiceModel)("DLInvoice/GetDLInvoiceModelListByStatus", paramList).ConfigureAwait(False)
