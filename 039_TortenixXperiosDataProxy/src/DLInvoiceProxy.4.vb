@@ -114,7 +114,7 @@ Partial Public Class DLInvoiceProxy
                                     xCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     xCmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    xCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", xDLInvoiceModel.LastSyncDateTime)
+                                    xCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", xDLInvoiceModel.LastSyncDateTime))
                                 End If
 
                                 Await xCmdUpdate.ExecuteNonQueryAsync
@@ -152,7 +152,7 @@ Partial Public Class DLInvoiceProxy
                                     xCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
                                     xCmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    xCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    xCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     xCmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", xDLInvoiceModel.LastSyncDateTime))
                                 End If
 
@@ -162,10 +162,10 @@ Partial Public Class DLInvoiceProxy
                                 ReplyToCaller.Success = False
                                 ReplyToCaller.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 ReplyToCaller.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(xCmdInsert)
-                                ' Unlike a failed select or update, a failed insert leaves the
-                                ' loop instead of returning, so the commit below still runs
-                                ' and keeps the rows written earlier in the batch.
-                                Exit For
+                                ' Like a failed select or update, a failed insert returns
+                                ' here, so the uncommitted transaction rolls back every row
+                                ' written earlier in the batch.
+                                Return ReplyToCaller
                             End Try
                         End If
                     Next
@@ -176,10 +176,9 @@ Partial Public Class DLInvoiceProxy
                     ReplyToCaller.Success = False
                     ReplyToCaller.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     ReplyToCaller.ErrorContext.AdditionalInformation = "Connection String : " & xConnection.Connection.ConnectionString
+                    Return ReplyToCaller
                 End Try
 
-                ' This is also reached after the outer catch, so whatever was written before
-                ' that failure is committed while the reply carries the error.
                 xTransaction.Commit()
 
             End Using
