@@ -98,6 +98,8 @@ Partial Public Class DLInvoiceProxy
         End If
 
 
+        If Filter = "" Then Return Response
+
         ' Distinct collapses several instalment lines on the same invoice into a single
         ' TransID.
         Dim sSQLCommand As String = $"Select Distinct TransID from tblDLInvoiceLine where {Filter}"
