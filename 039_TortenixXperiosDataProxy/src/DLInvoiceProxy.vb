@@ -64,7 +64,13 @@ Partial Public Class DLInvoiceProxy
 
             Dim CreateSQL As List(Of String) = DLInvoiceModel.GetCreateSQLite(Me.UseMasterDatabase)
             For Each strSQL In CreateSQL
-                LocalDatabase.ExecuteLocalSQL(strSQL, dbconn.Connection)
+                Dim dbct = LocalDatabase.ExecuteLocalSQL(strSQL, dbconn.Connection)
+                If dbct.Success = False Then
+                    retVal.Success = False
+                    retVal.ErrorContext = dbct.ErrorContext
+                    retVal.ReplyObject = False
+                    Return retVal
+                End If
             Next
             ' False means the table was just built and holds no rows yet.
             retVal.ReplyObject = False
@@ -132,13 +138,13 @@ Partial Public Class DLInvoiceProxy
     End Function
 
     Public Async Function GetDLInvoiceModelListByAcademicYearAsync(ByVal AcademicYear As System.Guid, ByVal DLInvoiceDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of DLInvoiceModel))
-        Dim OS As String = "AcademicYear=" & AcademicYear.ToString & "&DLInvoiceDependantsMask=" & DLInvoiceDependantsMask.ToString & vbTab & vbTab
+        Dim OS As String = "AcademicYear=" & AcademicYear.ToString & "&DLInvoiceDependantsMask=" & DLInvoiceDependantsMask.ToString
         Dim retVal = Await Me.GetModelListAsync(Of DLInvoiceModel)("DLInvoice/GetDLInvoiceModelListByAcademicYear", OS).ConfigureAwait(False)
         Return retVal
     End Function
 
     Public Async Function GetDLInvoiceModelListByAcademicYearTermAsync(ByVal AcademicYearTerm As System.Guid, ByVal DLInvoiceDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of DLInvoiceModel))
-        Dim OS As String = "AcademicYearTerm=" & AcademicYearTerm.ToString & "&DLInvoiceDependantsMask=" & DLInvoiceDependantsMask.ToString & vbTab & vbTab
+        Dim OS As String = "AcademicYearTerm=" & AcademicYearTerm.ToString & "&DLInvoiceDependantsMask=" & DLInvoiceDependantsMask.ToString
         Dim retVal = Await Me.GetModelListAsync(Of DLInvoiceModel)("DLInvoice/GetDLInvoiceModelListByAcademicYearTerm", OS).ConfigureAwait(False)
         Return retVal
     End Function
