@@ -72,7 +72,12 @@ Public Class DLJournalProxy
                 Dim createStatement As List(Of String) = Models.DLJournalModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each statement As String In createStatement
                     'Implicit trust in this SQL
-                    LocalDatabase.ExecuteLocalSQL(statement, database.Connection)
+                    Dim createTable = LocalDatabase.ExecuteLocalSQL(statement, database.Connection)
+                    If createTable.Success = False Then
+                        objectReply.Success = False
+                        objectReply.ErrorContext = createTable.ErrorContext
+                        Return objectReply
+                    End If
                 Next
                 ' False tells the caller that the table was created or rebuilt here. True means it
                 ' already existed at the expected version.
@@ -227,7 +232,7 @@ Public Class DLJournalProxy
                                             proxyUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                         Else
                                             proxyUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                            proxyUpdate.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                                            proxyUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                         End If
                                         Try
 
@@ -257,7 +262,7 @@ Public Class DLJournalProxy
                                             proxyInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                             proxyInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                         Else
-                                            proxyInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                            proxyInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             proxyInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                         End If
                                         Try
@@ -267,7 +272,7 @@ Public Class DLJournalProxy
                                             updateReply.Success = False
                                             updateReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             updateReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(proxyInsert)
-                                            Exit For
+                                            Return updateReply
                                         End Try
                                     End If
                                 Next
@@ -275,6 +280,7 @@ Public Class DLJournalProxy
                                 updateReply.Success = False
                                 updateReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 updateReply.ErrorContext.AdditionalInformation = "Connection String : " + dbConnection.Connection.ConnectionString
+                                Return updateReply
                             End Try
                         End Using
                     End Using
@@ -526,28 +532,28 @@ Public Class DLJournalProxy
 
     Public Async Function GetDLJournalModelListByAcademicYearAsync(ByVal AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of DLJournalModel))
 
-        Dim requestQuery As String = String.Format("AcademicYear={0}{1}", AcademicYear, vbTab & vbTab)
+        Dim requestQuery As String = String.Format("AcademicYear={0}", AcademicYear)
         Dim reply As ServerModelListReplyContext(Of DLJournalModel) = Await Me.GetModelListAsync(Of DLJournalModel)("DLJournal/GetDLJournalModelListByAcademicYear", requestQuery).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetDLJournalModelListByAcademicYearTermAsync(ByVal AcademicYearTerm As Guid) As Task(Of ServerModelListReplyContext(Of DLJournalModel))
 
-        Dim requestQuery As String = String.Format("AcademicYearTerm={0}{1}", AcademicYearTerm, vbTab & vbTab)
+        Dim requestQuery As String = String.Format("AcademicYearTerm={0}", AcademicYearTerm)
         Dim reply As ServerModelListReplyContext(Of DLJournalModel) = Await Me.GetModelListAsync(Of DLJournalModel)("DLJournal/GetDLJournalModelListByAcademicYearTerm", requestQuery).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetDLJournalModelListByDebtorAsync(ByVal Debtor As Guid) As Task(Of ServerModelListReplyContext(Of DLJournalModel))
 
-        Dim requestQuery As String = String.Format("Debtor={0}{1}", Debtor, vbTab & vbTab)
+        Dim requestQuery As String = String.Format("Debtor={0}", Debtor)
         Dim reply As ServerModelListReplyContext(Of DLJournalModel) = Await Me.GetModelListAsync(Of DLJournalModel)("DLJournal/GetDLJournalModelListByDebtor", requestQuery).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetDLJournalModelListByInvoiceTransIDAsync(ByVal InvoiceTransID As Guid) As Task(Of ServerModelListReplyContext(Of DLJournalModel))
 
-        Dim requestQuery As String = String.Format("InvoiceTransID={0}{1}", InvoiceTransID, vbTab & vbTab)
+        Dim requestQuery As String = String.Format("InvoiceTransID={0}", InvoiceTransID)
         Dim reply As ServerModelListReplyContext(Of DLJournalModel) = Await Me.GetModelListAsync(Of DLJournalModel)("DLJournal/GetDLJournalModelListByInvoiceTransID", requestQuery).ConfigureAwait(False)
         Return reply
     End Function
