@@ -87,7 +87,11 @@ Partial Public Class DLReceiptProxy
                 For Each sTable In aryTables
 
                     Dim i = LocalDatabase.ExecuteLocalSQL(sTable, Conn.Connection)
-
+                    If Not i.Success Then
+                        result.Success = False
+                        result.ErrorContext = i.ErrorContext
+                        Return (result)
+                    End If
                 Next
                 ' False tells the caller the table was just created or recreated, so it holds
                 ' no rows from before. True means the existing table was already at the
@@ -177,14 +181,14 @@ Partial Public Class DLReceiptProxy
 
     Public Async Function GetDLReceiptModelListByDebtorAsync(ByVal Debtor As Guid) As Task(Of ServerModelListReplyContext(Of DLReceiptModel))
 
-        Dim args As String = String.Format("Debtor={0}" & vbTab & vbTab, Debtor)
+        Dim args As String = String.Format("Debtor={0}", Debtor)
         Return Await GetModelListAsync(Of DLReceiptModel)("DLReceipt/GetDLReceiptModelListByDebtor", args).ConfigureAwait(False)
 
 
     End Function
     Public Async Function GetDLReceiptModelListByDebtorInvoiceTransIDAsync(ByVal Debtor As Guid, ByVal InvoiceTransID As Guid) As Task(Of ServerModelListReplyContext(Of DLReceiptModel))
 
-        Dim args As String = String.Format("Debtor={0}&InvoiceTransID={1}" & vbTab & vbTab, Debtor, InvoiceTransID)
+        Dim args As String = String.Format("Debtor={0}&InvoiceTransID={1}", Debtor, InvoiceTransID)
         Return Await GetModelListAsync(Of DLReceiptModel)("DLReceipt/GetDLReceiptModelListByDebtorInvoiceTransID", args).ConfigureAwait(False)
 
 
@@ -357,7 +361,7 @@ Partial Public Class DLReceiptProxy
                                 Else
 
                                     UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
 
                                 End If
                                 Await UpdateCommand.ExecuteNonQueryAsync()
@@ -393,7 +397,7 @@ Partial Public Class DLReceiptProxy
                                     InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 
                                 Else
-                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
 
                                 End If
@@ -402,7 +406,7 @@ Partial Public Class DLReceiptProxy
                                 result.Success = False
                                 result.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString)
                                 result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCommand)
-                                Exit For
+                                Return result
                             End Try
 
                         End If
@@ -411,7 +415,7 @@ Partial Public Class DLReceiptProxy
                     result.Success = False
                     result.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString)
                     result.ErrorContext.AdditionalInformation = "Connection String : " & Conn.Connection.ConnectionString
-
+                    Return result
                 End Try
                 ' The commit covers every row written by the loop above.
                 sTran.Commit()
@@ -738,14 +742,14 @@ Partial Public Class DLReceiptProxy
 
     Public Async Function GetDLReceiptModelListByAcademicYearAsync(ByVal AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of DLReceiptModel))
 
-        Dim args As String = String.Format("AcademicYear={0}" & vbTab & vbTab, AcademicYear)
+        Dim args As String = String.Format("AcademicYear={0}", AcademicYear)
         Return Await GetModelListAsync(Of DLReceiptModel)("DLReceipt/GetDLReceiptModelListByAcademicYear", args).ConfigureAwait(False)
 
 
     End Function
     Public Async Function GetDLReceiptModelListByCardTransactionAsync(ByVal CardTransaction As Guid) As Task(Of ServerModelListReplyContext(Of DLReceiptModel))
 
-        Dim args As String = String.Format("CardTransaction={0}" & vbTab & vbTab, CardTransaction)
+        Dim args As String = String.Format("CardTransaction={0}", CardTransaction)
         Return Await GetModelListAsync(Of DLReceiptModel)("DLReceipt/GetDLReceiptModelListByCardTransaction", args).ConfigureAwait(False)
 
 
