@@ -84,7 +84,12 @@ Partial Public Class DLRefundLineProxy
                 'We create the table here
                 Dim StructureSQL = DLRefundLineModel.GetCreateSQLite(UseMasterDatabase)
                 For Each SQL In StructureSQL
-                    LocalDatabase.ExecuteLocalSQL(SQL, Conn.Connection)
+                    Dim CreateTable = LocalDatabase.ExecuteLocalSQL(SQL, Conn.Connection)
+                    If Not CreateTable.Success Then
+                        RetVal.Success = False
+                        RetVal.ErrorContext = CreateTable.ErrorContext
+                        Return RetVal
+                    End If
                 Next
                 'Reset RetVal as a new table will not hold any data
                 RetVal.ReplyObject = False
@@ -213,7 +218,7 @@ Partial Public Class DLRefundLineProxy
                                     UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                                    UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
                                 Await UpdateCmd.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -244,7 +249,7 @@ Partial Public Class DLRefundLineProxy
                                 InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                             Else
-                                InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                             End If
                             Await InsertCmd.ExecuteNonQueryAsync
@@ -252,7 +257,7 @@ Partial Public Class DLRefundLineProxy
                             RetVal.Success = False
                             RetVal.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                             RetVal.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCmd)
-                            Exit For
+                            Return RetVal
                         End Try
                     Next
                 Catch ex As Exception
@@ -261,6 +266,7 @@ Partial Public Class DLRefundLineProxy
                     ' Reached for failures outside the per-command handlers. The connection
                     ' string is added to help locate the database file.
                     RetVal.ErrorContext.AdditionalInformation = "Connection String : " & Conn.Connection.ConnectionString
+                    Return RetVal
                 End Try
                 NT.Commit()
             End Using
@@ -511,13 +517,13 @@ Partial Public Class DLRefundLineProxy
 
 
     Public Async Function GetDLRefundLineModelListByCardTransactionAsync(CardTransaction As Guid) As Task(Of ServerModelListReplyContext(Of DLRefundLineModel))
-        Dim Parameters As String = String.Format("CardTransaction={0}" & vbTab & vbTab, CardTransaction)
+        Dim Parameters As String = String.Format("CardTransaction={0}", CardTransaction)
         Return Await GetModelListAsync(Of DLRefundLineModel)("DLRefundLine/GetDLRefundLineModelListByCardTransaction", Parameters).ConfigureAwait(False)
     End Function
 
 
     Public Async Function GetDLRefundLineModelListByTransIDAsync(TransID As Guid) As Task(Of ServerModelListReplyContext(Of DLRefundLineModel))
-        Dim Parameters As String = String.Format("TransID={0}" & vbTab & vbTab, TransID)
+        Dim Parameters As String = String.Format("TransID={0}", TransID)
         Return Await GetModelListAsync(Of DLRefundLineModel)("DLRefundLine/GetDLRefundLineModelListByTransID", Parameters).ConfigureAwait(False)
     End Function
 
