@@ -87,7 +87,12 @@ Public Class DLRefundProxy
                 '   Create replacement table
                 commandArray = DLRefundModel.GetCreateSQLite(UseMasterDatabase)
                 For Each commandText In commandArray
-                    LocalDatabase.ExecuteLocalSQL(commandText, DBS.Connection)
+                    Dim createRC As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(commandText, DBS.Connection)
+                    If createRC.Success = False Then
+                        ReplyObjects.Success = False
+                        ReplyObjects.ErrorContext = createRC.ErrorContext
+                        Return ReplyObjects
+                    End If
                 Next
 
                 '   Myobject was true to prove it wrong.... it wasn't wrong when it got 
@@ -310,7 +315,7 @@ Public Class DLRefundProxy
                                 Else
                                     '   Node Record being updated to master
                                     command_Update.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    command_Update.Parameters.AddWithValue("@LastSyncDateTime", modelObject.LastSyncDateTime)
+                                    command_Update.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", modelObject.LastSyncDateTime))
                                 End If
 
                                 Await command_Update.ExecuteNonQueryAsync
@@ -341,7 +346,7 @@ Public Class DLRefundProxy
                                     command_Insert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     '   Node Record being updated to master
-                                    command_Insert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    command_Insert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     command_Insert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", modelObject.LastSyncDateTime))
                                 End If
 
@@ -350,7 +355,7 @@ Public Class DLRefundProxy
                                 replyObject.Success = False
                                 replyObject.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                 replyObject.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(command_Insert)
-                                Exit For
+                                Return replyObject
                             End Try
                         End If
                     Next
@@ -358,6 +363,7 @@ Public Class DLRefundProxy
                     replyObject.Success = False
                     replyObject.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                     replyObject.ErrorContext.AdditionalInformation = "Connection String : " & dbs.Connection.ConnectionString
+                    Return replyObject
                 End Try
 
                 tran.Commit()
@@ -613,7 +619,7 @@ Public Class DLRefundProxy
                 & "from tblDLRefund " & vbTab _
                 & "inner join tblDLInvoice on tblDLInvoice.TransID = tblDLRefund.InvoiceTransID " & vbTab _
                 & "Inner join tblContact on tblDLInvoice.Debtor=tblContact.ContactID " & vbTab _
-                & "where tblDLRefund.Status='P'  "
+                & "where tblDLRefund.Status='P' and tblDLRefund.RecordDeleted = 0 "
             Using DBS As New DatabaseConnection
                 Using Command As New SqliteCommand(sql, DBS.Connection)
 
@@ -666,7 +672,7 @@ Public Class DLRefundProxy
             & vbTab & "from tblDLRefund " _
             & vbTab & "inner join tblDLInvoice on tblDLInvoice.TransID = tblDLRefund.InvoiceTransID " _
             & vbTab & "Inner join tblContact on tblDLInvoice.Debtor=tblContact.ContactID " _
-            & vbTab & "where tblDLRefund.Status='P'  "
+            & vbTab & "where tblDLRefund.Status='P' and tblDLRefund.RecordDeleted = 0 "
         Using DBS As New DatabaseConnection
             Using Command As New SqliteCommand(sql, DBS.Connection)
                 Dim Reader As SqliteDataReader
@@ -730,19 +736,19 @@ Public Class DLRefundProxy
         Return Await GetModelAsync(Of DLRefundModel)("DLRefund", queryFields).ConfigureAwait(False)
     End Function
     Public Async Function GetDLRefundModelListByDebtorAsync(Debtor As Guid, DLRefundDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of DLRefundModel))
-        Dim queryFields As String = String.Format("Debtor={0}&DLRefundDependantsMask={1}" & vbTab & vbTab, Debtor, DLRefundDependantsMask)
+        Dim queryFields As String = String.Format("Debtor={0}&DLRefundDependantsMask={1}", Debtor, DLRefundDependantsMask)
         Return Await GetModelListAsync(Of DLRefundModel)("DLRefund/GetDLRefundModelListByDebtor", queryFields).ConfigureAwait(False)
     End Function
     Public Async Function GetDLRefundModelListByDebtorInvoiceTransIDAsync(Debtor As Guid, InvoiceTransID As Guid, DLRefundDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of DLRefundModel))
-        Dim queryFields As String = String.Format("Debtor={0}&InvoiceTransID={1}&DLRefundDependantsMask={2}" & vbTab & vbTab, Debtor, InvoiceTransID, DLRefundDependantsMask)
+        Dim queryFields As String = String.Format("Debtor={0}&InvoiceTransID={1}&DLRefundDependantsMask={2}", Debtor, InvoiceTransID, DLRefundDependantsMask)
         Return Await GetModelListAsync(Of DLRefundModel)("DLRefund/GetDLRefundModelListByDebtorInvoiceTransID", queryFields).ConfigureAwait(False)
     End Function
     Public Async Function GetDLRefundModelListByAuthorisedByAsync(AuthorisedBy As Guid, DLRefundDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of DLRefundModel))
-        Dim queryFields As String = String.Format("AuthorisedBy={0}&DLRefundDependantsMask={1}" & vbTab & vbTab, AuthorisedBy, DLRefundDependantsMask)
+        Dim queryFields As String = String.Format("AuthorisedBy={0}&DLRefundDependantsMask={1}", AuthorisedBy, DLRefundDependantsMask)
         Return Await GetModelListAsync(Of DLRefundModel)("DLRefund/GetDLRefundModelListByAuthorisedBy", queryFields).ConfigureAwait(False)
     End Function
     Public Async Function GetDLRefundModelListByCreatedByAsync(CreatedBy As Guid, DLRefundDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of DLRefundModel))
-        Dim queryFields As String = String.Format("CreatedBy={0}&DLRefundDependantsMask={1}" & vbTab & vbTab, CreatedBy, DLRefundDependantsMask)
+        Dim queryFields As String = String.Format("CreatedBy={0}&DLRefundDependantsMask={1}", CreatedBy, DLRefundDependantsMask)
         Return Await GetModelListAsync(Of DLRefundModel)("DLRefund/GetDLRefundModelListByCreatedBy", queryFields).ConfigureAwait(False)
     End Function
 
