@@ -94,7 +94,12 @@ Public Class DashboardPartProxy
                 Dim sCommands As List(Of String) = DashboardPartModel.GetCreateSQLite(UseMasterDatabase)
 
                 For Each Sql In sCommands
-                    LocalDatabase.ExecuteLocalSQL(Sql, DBConn.Connection)
+                    Dim cReplyContext = LocalDatabase.ExecuteLocalSQL(Sql, DBConn.Connection)
+                    If Not cReplyContext.Success Then
+                        ServerReplyContext.Success = False
+                        ServerReplyContext.ErrorContext = cReplyContext.ErrorContext
+                        Return ServerReplyContext
+                    End If
                 Next
 
                 ' False tells the caller the table was rebuilt rather than found current.
@@ -233,7 +238,7 @@ Public Class DashboardPartProxy
                                     sqlUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     sqlUpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    sqlUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", Item.LastSyncDateTime)
+                                    sqlUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Item.LastSyncDateTime))
                                 End If
 
                                 Await sqlUpdateCmd.ExecuteNonQueryAsync
@@ -261,7 +266,7 @@ Public Class DashboardPartProxy
                                     sqlInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 
                                 Else
-                                    sqlInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    sqlInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     sqlInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Item.LastSyncDateTime))
                                 End If
                                 Await sqlInsertCmd.ExecuteNonQueryAsync
@@ -270,7 +275,7 @@ Public Class DashboardPartProxy
                                 ReplyContext.Success = False
                                 ReplyContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 ReplyContext.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(sqlInsertCmd)
-                                Exit For
+                                Return ReplyContext
 
                             End Try
                         End If
@@ -281,6 +286,7 @@ Public Class DashboardPartProxy
                     ReplyContext.Success = False
                     ReplyContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & dbConn.Connection.ConnectionString
+                    Return ReplyContext
                 End Try
 
                 transaction.Commit()
@@ -570,7 +576,7 @@ Public Class DashboardPartProxy
     ''' </summary>
     ''' <param name="DashboardItem">The parent key this query is being invoked from </param>
     Public Async Function GetDashboardPartModelListByDashboardItemAsync(DashboardItem As Guid) As Task(Of ServerModelListReplyContext(Of DashboardPartModel))
-        Dim QueryString As String = String.Format("DashboardItem={0}" & vbTab & vbTab, DashboardItem)
+        Dim QueryString As String = String.Format("DashboardItem={0}", DashboardItem)
         Return Await GetModelListAsync(Of DashboardPartModel)("DashboardPart/GetDashboardPartModelListByDashboardItem", QueryString).ConfigureAwait(False)
 
     End Function
@@ -580,7 +586,7 @@ Public Class DashboardPartProxy
     ''' </summary>
     ''' <param name="UserID">The parent key this query is being invoked from </param>
     Public Async Function GetDashboardPartModelListByUserIDAsync(UserID As Guid) As Task(Of ServerModelListReplyContext(Of DashboardPartModel))
-        Dim QueryString As String = String.Format("UserID={0}" & vbTab & vbTab, UserID)
+        Dim QueryString As String = String.Format("UserID={0}", UserID)
         Return Await GetModelListAsync(Of DashboardPartModel)("DashboardPart/GetDashboardPartModelListByUserID", QueryString).ConfigureAwait(False)
 
     End Function
