@@ -65,7 +65,12 @@ Public Class DataPointProxy
                 End If
                 Dim CreateLookups As List(Of String) = DataPointModel.GetCreateSQLite(UseMasterDatabase)
                 For Each CMD As String In CreateLookups
-                    LocalDatabase.ExecuteLocalSQL(CMD, dbLC.Connection)
+                    Dim CreateSQL As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(CMD, dbLC.Connection)
+                    If Not CreateSQL.Success Then
+                        SRC.Success = False
+                        SRC.ErrorContext = CreateSQL.ErrorContext
+                        Return SRC
+                    End If
                 Next
                 ' False tells the caller that the table was just created and is empty, so the
                 ' cache must be filled again from the service. True means the existing table
@@ -178,7 +183,7 @@ Public Class DataPointProxy
                                     UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     UpdateCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", M.LastSyncDateTime)
+                                    UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", M.LastSyncDateTime))
                                 End If
                                 Await UpdateCMD.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -201,7 +206,7 @@ Public Class DataPointProxy
                                     InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", M.LastSyncDateTime))
                                 End If
                                 Await InsertCMD.ExecuteNonQueryAsync
@@ -209,7 +214,7 @@ Public Class DataPointProxy
                                 SRC.Success = False
                                 SRC.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 SRC.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(InsertCMD)
-                                Exit For
+                                Return SRC
                             End Try
                         End If
                     Next
@@ -217,6 +222,7 @@ Public Class DataPointProxy
                     SRC.Success = False
                     SRC.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     SRC.ErrorContext.AdditionalInformation = "Connection String : " & dbLC.Connection.ConnectionString
+                    Return SRC
                 End Try
                 trans.Commit()
             End Using
@@ -412,7 +418,7 @@ Public Class DataPointProxy
     End Function
 
     Public Async Function GetDataPointModelListByCampaignAsync(Campaign As Guid, DataPointDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of DataPointModel))
-        Dim sURLParameters As String = $"Campaign={Campaign}&DataPointDependantsMask={DataPointDependantsMask}		"
+        Dim sURLParameters As String = $"Campaign={Campaign}&DataPointDependantsMask={DataPointDependantsMask}"
         Dim SRL As ServerModelListReplyContext(Of DataPointModel) = Await GetModelListAsync(Of DataPointModel)("DataPoint/GetDataPointModelListByCampaign", sURLParameters).ConfigureAwait(False)
         Return SRL
     End Function
