@@ -61,12 +61,12 @@ Public Class DatabaseConnection
             If ToDate < FromDate Then
                 m = 0
             Else
-                Dim p As Date = Date.MinValue
-                ' Adds the elapsed span to Date.MinValue (1 January of year 1) and counts the
-                ' calendar months reached. For example, 15 Jan to 20 Mar is 65 days, which gives 7
-                ' Mar of year 1, so 2 months.
-                Dim d As Date = (p + (ToDate - FromDate)).Value
-                m = (d.Year - 1) * 12 + (d.Month - 1)
+                ' Counts the whole calendar months from the start date to the end date. For
+                ' example, 15 Jan to 20 Mar is 2 months, and 1 Feb to 1 Mar is 1 month.
+                Dim f As Date = FromDate.Value
+                Dim t As Date = ToDate.Value
+                m = (t.Year - f.Year) * 12 + (t.Month - f.Month)
+                If t.Day < f.Day Then m -= 1
             End If
         End If
         Return m
