@@ -12,7 +12,7 @@ Partial Public Class DebtorProxy
     Public Async Function GetDebtorModelListByContactNameContactIDAsync(ContactName As String, ContactID As Guid) As Task(Of ServerModelListReplyContext(Of DebtorModel))
         ' Both values go into one query string joined by "&". The Guid is written in its default
         ' form of 32 hex digits in 8-4-4-4-12 groups with hyphens.
-        Dim parameters As String = $"ContactName={ContactName}&ContactID={ContactID}"
+        Dim parameters As String = $"ContactName={Uri.EscapeDataString(If(ContactName, ""))}&ContactID={ContactID}"
         ' ConfigureAwait(False) lets the rest of the call run off the caller's synchronization
         ' context. Nothing after the await needs that context, since the result is only passed
         ' back.
@@ -26,7 +26,7 @@ Partial Public Class DebtorProxy
     ''' <param name="ContactID">Contact Id for the Debtor.</param>
     ''' <returns>Zero or more Debtors that have the same Last Name.</returns>
     Public Async Function GetDebtorModelListByLastNameContactIDAsync(LastName As String, ContactID As Guid) As Task(Of ServerModelListReplyContext(Of DebtorModel))
-        Dim parameters As String = $"LastName={LastName}&ContactID={ContactID}"
+        Dim parameters As String = $"LastName={Uri.EscapeDataString(If(LastName, ""))}&ContactID={ContactID}"
         Return Await GetModelListAsync(Of DebtorModel)("Debtor/GetDebtorModelListByLastNameContactID", parameters).ConfigureAwait(False)
     End Function
 
@@ -36,7 +36,7 @@ Partial Public Class DebtorProxy
     ''' <param name="PostCode">The postcode associated with one or more Debtors.</param>
     ''' <returns>Zero or more Debtors that have a matching post code.</returns>
     Public Async Function GetDebtorModelListByPostCodeAsync(PostCode As String) As Task(Of ServerModelListReplyContext(Of DebtorModel))
-        Dim parameters As String = $"PostCode={PostCode}"
+        Dim parameters As String = $"PostCode={Uri.EscapeDataString(If(PostCode, ""))}"
         Return Await GetModelListAsync(Of DebtorModel)("Debtor/GetDebtorModelListByPostCode", parameters).ConfigureAwait(False)
     End Function
 
@@ -70,7 +70,7 @@ Partial Public Class DebtorProxy
     ''' <param name="Town">The town associated with one or more debtors.</param>
     ''' <returns>Zero or more Debtors that have the same town.</returns>
     Public Async Function GetDebtorModelListByTownAsync(Town As String) As Task(Of ServerModelListReplyContext(Of DebtorModel))
-        Dim parameters As String = $"Town={Town}"
+        Dim parameters As String = $"Town={Uri.EscapeDataString(If(Town, ""))}"
         Return Await GetModelListAsync(Of DebtorModel)("Debtor/GetDebtorModelListByTown", parameters).ConfigureAwait(False)
     End Function
 
@@ -80,7 +80,7 @@ Partial Public Class DebtorProxy
     ''' <param name="Email">The email address associated with one or more debtors.</param>
     ''' <returns>Zero or more Debtors that have the same email address.</returns>
     Public Async Function GetDebtorModelListByEmailAsync(Email As String) As Task(Of ServerModelListReplyContext(Of DebtorModel))
-        Dim parameters As String = $"Email={Email}"
+        Dim parameters As String = $"Email={Uri.EscapeDataString(If(Email, ""))}"
         Return Await GetModelListAsync(Of DebtorModel)("Debtor/GetDebtorModelListByEmail", parameters).ConfigureAwait(False)
     End Function
 
