@@ -7,7 +7,7 @@ Partial Public Class DebtorProxy
 #Region "Custom Functions"
 
     Public Async Function GetDebtorModelListByWorkEmailAsync(WorkEmail As String) As Task(Of ServerModelListReplyContext(Of DebtorModel))
-        Dim args As String = String.Format("WorkEmail={0}", WorkEmail)
+        Dim args As String = String.Format("WorkEmail={0}", Uri.EscapeDataString(If(WorkEmail, String.Empty)))
 
         Dim retval = Await MyBase.GetModelListAsync(Of DebtorModel)("Debtor/GetDebtorModelListByWorkEmail", args).ConfigureAwait(False)
 
@@ -19,7 +19,7 @@ Partial Public Class DebtorProxy
     ''' </summary>
     Public Async Function GetDebtorModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmailAsync(Individual As Boolean, ContactName As String, FirstName As String, LastName As String, Email As String, FinanceEmail As String) As Task(Of ServerModelListReplyContext(Of DebtorModel))
         ' Booleans format as True or False, giving for example "Individual=True&ContactName=...".
-        Dim args As String = String.Format("Individual={0}&ContactName={1}&FirstName={2}&LastName={3}&Email={4}&FinanceEmail={5}", Individual, ContactName, FirstName, LastName, Email, FinanceEmail)
+        Dim args As String = String.Format("Individual={0}&ContactName={1}&FirstName={2}&LastName={3}&Email={4}&FinanceEmail={5}", Individual, Uri.EscapeDataString(If(ContactName, String.Empty)), Uri.EscapeDataString(If(FirstName, String.Empty)), Uri.EscapeDataString(If(LastName, String.Empty)), Uri.EscapeDataString(If(Email, String.Empty)), Uri.EscapeDataString(If(FinanceEmail, String.Empty)))
 
         Dim retval = Await MyBase.GetModelListAsync(Of DebtorModel)("Debtor/GetDebtorModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmail", args).ConfigureAwait(False)
 
@@ -79,7 +79,7 @@ Partial Public Class DebtorProxy
 
     Public Async Function UpdateDebtorToSyncAsync(RecordInSync As Boolean, DebtorModel As DebtorModel) As Task(Of ServerReplyContext)
         ' A single model is wrapped in a one-item list so it goes through the list sync update.
-        Dim retval = Await UpdateDebtorListToSyncAsync(RecordInSync, New List(Of DebtorModel) From {DebtorModel})
+        Dim retval = Await UpdateDebtorListToSyncAsync(RecordInSync, New List(Of DebtorModel) From {DebtorModel}).ConfigureAwait(False)
 
         Return retval
     End Function
