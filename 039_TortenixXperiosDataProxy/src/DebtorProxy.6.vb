@@ -49,10 +49,8 @@ Partial Public Class DebtorProxy
                 InsertDebtorCommand.CommandType = CommandType.Text
 
                 Try
-                    ' The select and update paths Return from inside the Using blocks without
-                    ' committing, so disposal rolls the whole batch back. The insert path uses
-                    ' Exit For instead, which still reaches TR.Commit and keeps rows already
-                    ' written.
+                    ' The select, update and insert paths Return from inside the Using blocks
+                    ' without committing, so disposal rolls the whole batch back.
                     For Each DebtorModel In DebtorModels
                         Dim blnInsert As Boolean = False
                         With DebtorModel
@@ -116,10 +114,9 @@ Partial Public Class DebtorProxy
                                         UpdateDebtorCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", System.DateTime.Now))
                                     Else
                                         UpdateDebtorCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", System.DateTime.Now))
-                                        ' The model's LastSyncDateTime is bound as is here, while
-                                        ' the insert branch formats it to the millisecond string
-                                        ' first.
-                                        UpdateDebtorCommand.Parameters.AddWithValue("@LastSyncDateTime", .LastSyncDateTime)
+                                        ' As in the insert branch, the model's LastSyncDateTime is
+                                        ' formatted to the millisecond string first.
+                                        UpdateDebtorCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", .LastSyncDateTime))
                                     End If
                                     Await UpdateDebtorCommand.ExecuteNonQueryAsync()
                                 Catch ex As Exception
@@ -158,11 +155,9 @@ Partial Public Class DebtorProxy
                                         InsertDebtorCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                         InsertDebtorCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", System.DateTime.Now))
                                     Else
-                                        ' Unlike the update branch, ModifiedDateTime is bound as a
-                                        ' DateTime value, so its stored text depends on the
-                                        ' provider's DateTime conversion rather than the explicit
-                                        ' format string.
-                                        InsertDebtorCommand.Parameters.AddWithValue("@ModifiedDateTime", System.DateTime.Now)
+                                        ' As in the update branch, ModifiedDateTime is bound as the
+                                        ' local time as text with milliseconds.
+                                        InsertDebtorCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", System.DateTime.Now))
                                         InsertDebtorCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", .LastSyncDateTime))
                                     End If
                                     Await InsertDebtorCommand.ExecuteNonQueryAsync()
@@ -170,23 +165,23 @@ Partial Public Class DebtorProxy
                                     ReplyContext.Success = False
                                     ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
                                     ReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertDebtorCommand)
-                                    ' Leaves the loop, so records after the failing one are
-                                    ' skipped, but the commit below still runs.
-                                    Exit For
+                                    ' Returns without committing, so the whole batch is rolled
+                                    ' back.
+                                    Return ReplyContext
                                 End Try
                             End If 'InsertOrUpdate
                         End With
                     Next
                 Catch ex As Exception
                     ' Catches anything thrown outside the per-statement handlers, such as a
-                    ' Nothing list. The connection string goes into the reply, and the commit
-                    ' below still runs.
+                    ' Nothing list. The connection string goes into the reply, and the batch
+                    ' is rolled back without committing.
                     ReplyContext.Success = False
                     ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
                     ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & DC.Connection.ConnectionString
+                    Return ReplyContext
                 End Try
-                ' Reached after a full loop, after an insert failure and after the outer catch. It
-                ' is not reached after a select or update failure.
+                ' Reached only after a full loop. It is not reached after any failure.
                 TR.Commit()
             End Using
         End Using
