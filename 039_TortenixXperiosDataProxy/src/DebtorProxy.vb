@@ -268,7 +268,7 @@ Partial Public Class DebtorProxy
     End Function
     'Debtor_GenerateCreditsFromMissingLessons
     Public Async Function GenerateCreditsFromMissingLessonsAsync(HTML As String, WebLink As String) As Task(Of ServerModelListReplyContext(Of Debtor_GenerateCreditsFromMissingLessonsModel))
-        Dim data As String = String.Format("HTML={0}&WebLink={1}", HTML, WebLink)
+        Dim data As String = String.Format("HTML={0}&WebLink={1}", System.Net.WebUtility.UrlEncode(HTML), System.Net.WebUtility.UrlEncode(WebLink))
         ' ConfigureAwait(False) lets the continuation run without the caller's synchronisation
         ' context.
         Return Await GetModelListAsync(Of Debtor_GenerateCreditsFromMissingLessonsModel)("Debtor/GenerateCreditsFromMissingLessons", data).ConfigureAwait(False)
