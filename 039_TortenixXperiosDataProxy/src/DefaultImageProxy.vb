@@ -74,7 +74,12 @@ Partial Public Class DefaultImageProxy
 
                 Dim SQLs = DefaultImageModel.GetCreateSQLite(UseMasterDatabase)
                 For Each SQL In SQLs
-                    LocalDatabase.ExecuteLocalSQL(SQL, conn.Connection)
+                    Dim CreateResult = LocalDatabase.ExecuteLocalSQL(SQL, conn.Connection)
+                    If CreateResult.Success = False Then
+                        Result.Success = False
+                        Result.ErrorContext = CreateResult.ErrorContext
+                        Return Result
+                    End If
 
                 Next
                 ' False tells the caller the table was created or rebuilt and is now empty. True
@@ -212,7 +217,7 @@ Partial Public Class DefaultImageProxy
 
                                 Else
                                     UpdateCMD.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", DefaultImageModel.LastSyncDateTime)
+                                    UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{DefaultImageModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 
                                 End If
 
@@ -238,7 +243,7 @@ Partial Public Class DefaultImageProxy
                                     InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
 
                                 Else
-                                    InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{DefaultImageModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 
                                 End If
@@ -249,7 +254,7 @@ Partial Public Class DefaultImageProxy
                                 Result.Success = False
                                 Result.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 Result.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(InsertCMD)
-                                Exit For
+                                Return Result
                             End Try
                         End If
                     Next
@@ -257,10 +262,11 @@ Partial Public Class DefaultImageProxy
                     Result.Success = False
                     Result.ErrorContext = GetErrorContext(Ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     Result.ErrorContext.AdditionalInformation = "Connection String : " & Conn.Connection.ConnectionString
+                    Return Result
                 End Try
 
-                ' Rows written before an insert failure stop the loop are still committed here.
-                ' The early Return paths for exists and update failures leave the Using without a
+                ' Rows written by the loop are committed here once it completes.
+                ' The early Return paths for exists, update and insert failures and the outer catch leave the Using without a
                 ' commit, so the transaction is rolled back on dispose.
                 Trans.Commit()
 
