@@ -80,7 +80,12 @@ Partial Public Class DepartmentProxy
 
                 Dim CreateSQL As List(Of String) = DepartmentModel.GetCreateSQLite(UseMasterDatabase)
                 For Each s As String In CreateSQL
-                    LocalDatabase.ExecuteLocalSQL(s, Conn.Connection)
+                    Dim CreateSrc As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(s, Conn.Connection)
+                    If CreateSrc.Success = False Then
+                        RC.Success = False
+                        RC.ErrorContext = CreateSrc.ErrorContext
+                        Return RC
+                    End If
                 Next
 
                 ' ReplyObject True means the table was already usable; False tells the caller it
@@ -123,15 +128,12 @@ Partial Public Class DepartmentProxy
             ' commands.
             Using tfn = Conn.Connection.BeginTransaction(True)
                 Try
-                    Dim uCmdFetch As Microsoft.Data.Sqlite.SqliteCommand
-                    uCmdFetch = New Microsoft.Data.Sqlite.SqliteCommand("Select [Department] from " & ObjectName & " where Department = @Department" & "", Conn.Connection, tfn)
+                    Using uCmdFetch As Microsoft.Data.Sqlite.SqliteCommand = New Microsoft.Data.Sqlite.SqliteCommand("Select [Department] from " & ObjectName & " where Department = @Department" & "", Conn.Connection, tfn)
                     uCmdFetch.CommandType = System.Data.CommandType.Text
-                    Dim uCmdUpdate As Microsoft.Data.Sqlite.SqliteCommand
-                    uCmdUpdate = New Microsoft.Data.Sqlite.SqliteCommand("Update " & ObjectName & " Set [Department] = @Department,[DepartmentDsc] = @DepartmentDsc,[Archive] = @Archive,[ModifiedDateTime] = @ModifiedDateTime, [LastSyncDateTime] = @LastSyncDateTime Where  [Department]= @Department", Conn.Connection, tfn)
+                    Using uCmdUpdate As Microsoft.Data.Sqlite.SqliteCommand = New Microsoft.Data.Sqlite.SqliteCommand("Update " & ObjectName & " Set [Department] = @Department,[DepartmentDsc] = @DepartmentDsc,[Archive] = @Archive,[ModifiedDateTime] = @ModifiedDateTime, [LastSyncDateTime] = @LastSyncDateTime Where  [Department]= @Department", Conn.Connection, tfn)
                     uCmdUpdate.CommandType = System.Data.CommandType.Text
 
-                    Dim iCmdInsert As Microsoft.Data.Sqlite.SqliteCommand
-                    iCmdInsert = New Microsoft.Data.Sqlite.SqliteCommand("Insert into " & ObjectName & "([Department],[DepartmentDsc],[Archive],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted]) values (@Department,@DepartmentDsc,@Archive,@ModifiedDateTime,@LastSyncDateTime,0)", Conn.Connection, tfn)
+                    Using iCmdInsert As Microsoft.Data.Sqlite.SqliteCommand = New Microsoft.Data.Sqlite.SqliteCommand("Insert into " & ObjectName & "([Department],[DepartmentDsc],[Archive],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted]) values (@Department,@DepartmentDsc,@Archive,@ModifiedDateTime,@LastSyncDateTime,0)", Conn.Connection, tfn)
                     iCmdInsert.CommandType = System.Data.CommandType.Text
 
                     For Each DepartmentModel As DepartmentModel In DepartmentModels
@@ -179,7 +181,7 @@ Partial Public Class DepartmentProxy
                                     uCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     uCmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    uCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", DepartmentModel.LastSyncDateTime)
+                                    uCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DepartmentModel.LastSyncDateTime))
                                 End If
 
                                 Await uCmdUpdate.ExecuteNonQueryAsync()
@@ -201,7 +203,7 @@ Partial Public Class DepartmentProxy
                                     iCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
                                     iCmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    iCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    iCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     iCmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DepartmentModel.LastSyncDateTime))
                                 End If
 
@@ -217,12 +219,15 @@ Partial Public Class DepartmentProxy
                         End If
 
                     Next
+                    End Using
+                    End Using
+                    End Using
                 Catch ex As Exception
                     RC.Success = False
                     RC.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod().ToString())
                     RC.ErrorContext.AdditionalInformation = "Connection String : " & Conn.Connection.ConnectionString
                 End Try
-                tfn.Commit()
+                If RC.Success Then tfn.Commit()
             End Using
         End Using
 
