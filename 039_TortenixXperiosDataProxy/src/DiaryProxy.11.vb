@@ -6,30 +6,29 @@ Partial Public Class DiaryProxy
 
     Public Async Function GetDiaryModelListByTeacherIDAsync(ByVal TeacherID As Guid) As Task(Of ServerModelListReplyContext(Of DiaryModel))
 
-        ' The value is followed by two tab characters, unlike the combined filters below,
-        ' which join keys with "&"; keep each method's layout as it is.
-        Dim parameters As String = $"TeacherID={TeacherID}{vbTab}{vbTab}"
+        ' The combined filters below join keys with "&"; keep each method's layout as it is.
+        Dim parameters As String = $"TeacherID={TeacherID}"
         Return Await Me.GetModelListAsync(Of DiaryModel)("Diary/GetDiaryModelListByTeacherID", parameters).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetDiaryModelListByTeacherContractAsync(ByVal TeacherContract As Guid) As Task(Of ServerModelListReplyContext(Of DiaryModel))
 
-        Dim parameters As String = $"TeacherContract={TeacherContract}{vbTab}{vbTab}"
+        Dim parameters As String = $"TeacherContract={TeacherContract}"
         Return Await Me.GetModelListAsync(Of DiaryModel)("Diary/GetDiaryModelListByTeacherContract", parameters).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetDiaryModelListByTuitionApplicantAsync(ByVal TuitionApplicant As Guid) As Task(Of ServerModelListReplyContext(Of DiaryModel))
 
-        Dim parameters As String = $"TuitionApplicant={TuitionApplicant}{vbTab}{vbTab}"
+        Dim parameters As String = $"TuitionApplicant={TuitionApplicant}"
         Return Await Me.GetModelListAsync(Of DiaryModel)("Diary/GetDiaryModelListByTuitionApplicant", parameters).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetDiaryModelListByVenueRoomAsync(ByVal VenueRoom As Guid) As Task(Of ServerModelListReplyContext(Of DiaryModel))
 
-        Dim parameters As String = $"VenueRoom={VenueRoom}{vbTab}{vbTab}"
+        Dim parameters As String = $"VenueRoom={VenueRoom}"
         Return Await Me.GetModelListAsync(Of DiaryModel)("Diary/GetDiaryModelListByVenueRoom", parameters).ConfigureAwait(False)
 
     End Function
@@ -38,8 +37,8 @@ Partial Public Class DiaryProxy
 
         ' Every key is always sent: a null date or Guid interpolates as empty text after "=".
         ' The quoted literals keep the separators fixed, and "Z" is written as text, so a time
-        ' of 9:05:03.5 renders as "09:05:03.500Z".
-        Dim parameters As String = $"ContactCategory={ContactCategory}&CreditProcessed={CreditProcessed?.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}&Owner={Owner}&ActivityPlanYear={ActivityPlanYear}&SessionNo={SessionNo}&StartDateTime={StartDateTime?.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}&RegisterKey={RegisterKey}"
+        ' of 9:05:03.5, once converted to UTC, renders as "09:05:03.500Z".
+        Dim parameters As String = $"ContactCategory={ContactCategory}&CreditProcessed={CreditProcessed?.ToUniversalTime().ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}&Owner={Owner}&ActivityPlanYear={ActivityPlanYear}&SessionNo={SessionNo}&StartDateTime={StartDateTime?.ToUniversalTime().ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}&RegisterKey={RegisterKey}"
         Return Await Me.GetModelListAsync(Of DiaryModel)("Diary/GetDiaryModelListByContactCategoryCreditProcessedOwnerActivityPlanYearSessionNoStartDateTimeRegisterKey", parameters).ConfigureAwait(False)
 
     End Function
