@@ -33,7 +33,7 @@ Partial Public Class DiaryProxy
     Public Async Function GetDiaryModelListByOwnerStartDateTimeAsync(Owner As Guid, StartDateTime As DateTime?) As Task(Of ServerModelListReplyContext(Of DiaryModel))
         ' A null StartDateTime sends an empty value, "StartDateTime=", rather than leaving the
         ' parameter out.
-        Dim CriteriaString As String = $"Owner={Owner}&StartDateTime={If(StartDateTime Is Nothing, "", StartDateTime.Value.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"))}"
+        Dim CriteriaString As String = $"Owner={Owner}&StartDateTime={If(StartDateTime Is Nothing, "", StartDateTime.Value.ToUniversalTime().ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"))}"
         Return Await GetModelListAsync(Of DiaryModel)("Diary/GetDiaryModelListByOwnerStartDateTime", CriteriaString).ConfigureAwait(False)
     End Function
 
