@@ -154,10 +154,10 @@ Partial Public Class DiaryProxy
                                     _updateSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now()))
                                 Else
                                     _updateSQLCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now()))
-                                    ' The model's LastSyncDateTime is bound as it stands,
-                                    ' without formatting, so the previous sync time is kept
-                                    ' while the row is stamped as modified.
-                                    _updateSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", _diaryModel.LastSyncDateTime)
+                                    ' The model's LastSyncDateTime is formatted the same way,
+                                    ' so the previous sync time is kept while the row is
+                                    ' stamped as modified.
+                                    _updateSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", _diaryModel.LastSyncDateTime))
                                 End If
 
                                 Await _updateSQLCommand.ExecuteNonQueryAsync()
@@ -230,12 +230,10 @@ Partial Public Class DiaryProxy
                                     _SQLCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     _SQLCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now()))
                                 Else
-                                    ' Unlike the update path, ModifiedDateTime is bound here
-                                    ' as a Date, so its stored text follows the provider's
-                                    ' DateTime conversion rather than the "yyyy-MM-dd
-                                    ' HH:mm:ss.fff" pattern. On this path it is
-                                    ' LastSyncDateTime that is formatted from the model.
-                                    _SQLCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now())
+                                    ' As on the update path, ModifiedDateTime and the model's
+                                    ' LastSyncDateTime use the "yyyy-MM-dd HH:mm:ss.fff"
+                                    ' pattern.
+                                    _SQLCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now()))
                                     _SQLCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", _diaryModel.LastSyncDateTime))
                                 End If
 
@@ -244,11 +242,9 @@ Partial Public Class DiaryProxy
                                 _serverReplyContext.Success = False
                                 _serverReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                 _serverReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(_SQLCommand)
-                                ' An insert failure leaves the loop with Exit For instead of
-                                ' returning, so the Commit below still runs. Entries written
-                                ' earlier in this batch stay saved while the reply reports
-                                ' Success = False.
-                                Exit For
+                                ' As with a select or update failure, this early return skips
+                                ' Commit, so the whole batch is rolled back.
+                                Return _serverReplyContext
                             End Try
 
                         End If
@@ -257,15 +253,14 @@ Partial Public Class DiaryProxy
                 Catch ex As Exception
                     ' This catches failures outside the per-command handlers, for example a
                     ' Nothing DiaryModels list, which For Each cannot iterate. The connection
-                    ' string is recorded instead of a command, and execution then falls
-                    ' through to Commit.
+                    ' string is recorded instead of a command, and the return skips Commit.
                     _serverReplyContext.Success = False
                     _serverReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                     _serverReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & _dbConnection.Connection.ConnectionString
+                    Return _serverReplyContext
                 End Try
 
-                ' Commit is reached after a full loop, after an insert failure and after the
-                ' outer catch, so it also runs when Success has been set to False. With an
+                ' Commit is reached only after a full loop. With an
                 ' empty list nothing is written and an empty transaction is committed.
                 _dbTransaction.Commit()
 
