@@ -43,7 +43,7 @@ Partial Public Class DiaryProxy
         ' Both dates are written to millisecond precision, as year-month-day
         ' hours:minutes:seconds.fff. Any finer part of a Date is dropped, so only the
         ' truncated value is compared.
-        Return Await DiaryLookupAsync(String.Format(
+        Return Await DiaryLookupAsync(String.Format(System.Globalization.CultureInfo.InvariantCulture,
                                       TableName & ".ContactCategory = '{0}' And " &
                                       TableName & ".CreditProcessed = '{1:yyyy-MM-dd HH:mm:ss.fff}' And " &
                                       TableName & ".Owner = '{2}' And " &
