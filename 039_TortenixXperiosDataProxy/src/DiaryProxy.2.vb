@@ -28,7 +28,7 @@ Partial Public Class DiaryProxy
         Dim TableName As String = If(UseMasterDatabase = True, "tblDiaryMaster", "tblDiary")
         ' The match only works if the stored text is in exactly this millisecond format. A value
         ' that differs only in precision will not match.
-        Dim WhereCriteria As String = String.Format("{0}.Owner = '{1}' And {0}.StartDateTime = '{2:yyyy-MM-dd HH:mm:ss.fff}'", TableName, Owner, StartDateTime)
+        Dim WhereCriteria As String = String.Format(System.Globalization.CultureInfo.InvariantCulture, "{0}.Owner = '{1}' And {0}.StartDateTime = '{2:yyyy-MM-dd HH:mm:ss.fff}'", TableName, Owner, StartDateTime)
         Return Await Me.DiaryLookupAsync(WhereCriteria)
 
     End Function
