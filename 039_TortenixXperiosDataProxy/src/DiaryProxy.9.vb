@@ -55,7 +55,7 @@ Partial Public Class DiaryProxy
     End Function
 
     Public Async Function GetDiaryModelListByAcademicYearAsync(ByVal AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of DiaryModel))
-        Dim Arguments As String = $"AcademicYear={AcademicYear}" & Chr(9) & Chr(9)
+        Dim Arguments As String = $"AcademicYear={AcademicYear}"
         Dim Result As ServerModelListReplyContext(Of DiaryModel) = Await GetModelListAsync(Of DiaryModel)("Diary/GetDiaryModelListByAcademicYear", Arguments).ConfigureAwait(False)
         Return Result
     End Function
