@@ -78,7 +78,13 @@ Partial Public Class DiaryProxy
 
                         Dim lModel As List(Of String) = DiaryModel.GetCreateSQLite(UseMasterDatabase)
                         For Each sql As String In lModel
-                            LocalDatabase.ExecuteLocalSQL(sql, cnn.Connection)
+                            Dim createRS As ServerReplyContext =
+                                LocalDatabase.ExecuteLocalSQL(sql, cnn.Connection)
+                            If Not createRS.Success Then
+                                toReturn.Success = False
+                                toReturn.ErrorContext = createRS.ErrorContext
+                                Return toReturn
+                            End If
                         Next
 
                         ' False tells the caller the table is new and empty rather than
@@ -287,7 +293,7 @@ Partial Public Class DiaryProxy
         ' SessionNo is compared in quotes as text. For example, session 3 becomes SessionNo =
         ' '3'.
         Dim where As String = $"{prefix}.ActivityPlanYear = '{ActivityPlanYear}' And {prefix}.SessionNo = '{SessionNo}'"
-        Return Await DiaryLookupAsync(where)
+        Return Await DiaryLookupAsync(where).ConfigureAwait(False)
     End Function
 
 
