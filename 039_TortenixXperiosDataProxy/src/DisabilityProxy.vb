@@ -71,6 +71,11 @@ Public Class DisabilityProxy
 
                 For Each strsql In lstTableUpgrade
                     Dim toReply = LocalDatabase.ExecuteLocalSQL(strsql, dbc.Connection)
+                    If Not toReply.Success Then
+                        sro.Success = False
+                        sro.ErrorContext = toReply.ErrorContext
+                        Return sro
+                    End If
                 Next
                 sro.ReplyObject = False
 
@@ -124,11 +129,11 @@ Public Class DisabilityProxy
 
             Using sqlTrans As SqliteTransaction = dbc.Connection.BeginTransaction(True)
 
-                Dim sqlcmd As New SqliteCommand("Select [Disability] from " & strTableName & " where Disability = @Disability" _
+                Using sqlcmd As New SqliteCommand("Select [Disability] from " & strTableName & " where Disability = @Disability" _
                         , dbc.Connection, sqlTrans)
                 sqlcmd.CommandType = CommandType.Text
 
-                Dim sqlcmdUpdate As New SqliteCommand("Update " & strTableName & " Set " _
+                Using sqlcmdUpdate As New SqliteCommand("Update " & strTableName & " Set " _
                     & "[Disability] = @Disability," _
                     & "[DisabilityDsc] = @DisabilityDsc," _
                     & "[Archive] = @Archive," _
@@ -138,7 +143,7 @@ Public Class DisabilityProxy
                     , dbc.Connection, sqlTrans)
                 sqlcmdUpdate.CommandType = CommandType.Text
 
-                Dim sqlcmdInsert As New SqliteCommand("Insert into " & strTableName & "([Disability],[DisabilityDsc],[Archive],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted])" _
+                Using sqlcmdInsert As New SqliteCommand("Insert into " & strTableName & "([Disability],[DisabilityDsc],[Archive],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted])" _
                     & " values (@Disability,@DisabilityDsc,@Archive,@ModifiedDateTime,@LastSyncDateTime,0)" _
                     , dbc.Connection, sqlTrans)
                 sqlcmdInsert.CommandType = CommandType.Text
@@ -175,7 +180,7 @@ Public Class DisabilityProxy
                                     sqlcmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     sqlcmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    sqlcmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", obj.LastSyncDateTime)
+                                    sqlcmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{obj.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await sqlcmdUpdate.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -196,7 +201,7 @@ Public Class DisabilityProxy
                                     sqlcmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     sqlcmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    sqlcmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    sqlcmdInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     sqlcmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{obj.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await sqlcmdInsert.ExecuteNonQueryAsync()
@@ -213,7 +218,10 @@ Public Class DisabilityProxy
                     sro.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     sro.ErrorContext.AdditionalInformation = "Connection String : " & dbc.Connection.ConnectionString
                 End Try
-                sqlTrans.Commit()
+                End Using
+                End Using
+                End Using
+                If sro.Success Then sqlTrans.Commit()
 
             End Using
 
