@@ -85,7 +85,12 @@ Public Class ErrorLogProxy
                 Dim _SQL = ErrorLogModel.GetCreateSQLite(UseMasterDatabase)
                 ' The statements run in the order GetCreateSQLite returns them.
                 For Each _s In _SQL
-                    LocalDatabase.ExecuteLocalSQL(_s, _DBC.Connection)
+                    Dim _createReply = LocalDatabase.ExecuteLocalSQL(_s, _DBC.Connection)
+                    If Not _createReply.Success Then
+                        _Response.Success = False
+                        _Response.ErrorContext = _createReply.ErrorContext
+                        Return _Response
+                    End If
                 Next
 
                 _Response.ReplyObject = False
@@ -235,7 +240,7 @@ Public Class ErrorLogProxy
                                                 _SQLiteCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now()))
                                             Else
                                                 _SQLiteCommandUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now()))
-                                                _SQLiteCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", _ErrorLogModel.LastSyncDateTime)
+                                                _SQLiteCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", _ErrorLogModel.LastSyncDateTime))
                                             End If
 
 
@@ -270,7 +275,7 @@ Public Class ErrorLogProxy
                                                 _SQLiteCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 _SQLiteCommandInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now()))
                                             Else
-                                                _SQLiteCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now())
+                                                _SQLiteCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now()))
                                                 _SQLiteCommandInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", _ErrorLogModel.LastSyncDateTime))
                                             End If
 
@@ -280,11 +285,9 @@ Public Class ErrorLogProxy
                                             _response.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             _response.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(_SQLiteCommandInsert)
 
-                                            ' Leaves the loop instead of returning, so control
-                                            ' falls through to Commit below: rows written
-                                            ' earlier in this batch are kept while Success stays
-                                            ' False.
-                                            Exit For
+                                            ' As with the update, this return rolls back every
+                                            ' row already written in this batch.
+                                            Return _response
                                         End Try
 
 
@@ -299,11 +302,12 @@ Public Class ErrorLogProxy
 
 
                 Catch ex As Exception
-                    ' Errors outside the per-row handlers land here and still reach Commit
-                    ' below, so whatever the loop had written by then is kept.
+                    ' Errors outside the per-row handlers land here and return before Commit,
+                    ' so whatever the loop had written by then is rolled back.
                     _response.Success = False
                     _response.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     _response.ErrorContext.AdditionalInformation = $"Connection String : {_DBC.Connection.ConnectionString}"
+                    Return _response
                 End Try
 
                 _DBT.Commit()
@@ -577,7 +581,7 @@ Public Class ErrorLogProxy
     End Function
     Public Async Function GetErrorLogModelListByErrorLogAsync(ByVal ErrorLog As Guid) As Task(Of ServerModelListReplyContext(Of ErrorLogModel))
 
-        Dim _Query As String = $"ErrorLog={ErrorLog}{vbTab}{vbTab}"
+        Dim _Query As String = $"ErrorLog={ErrorLog}"
         Dim _response = Await GetModelListAsync(Of ErrorLogModel)("ErrorLog/GetErrorLogModelListByErrorLog", _Query).ConfigureAwait(False)
 
         Return _response
