@@ -79,7 +79,12 @@ Public Class EventDelegateExtraProxy
                 Dim sql As List(Of String) = EventDelegateExtraModel.GetCreateSQLite(UseMasterDatabase)
 
                 For Each CMD As String In sql
-                    LocalDatabase.ExecuteLocalSQL(CMD, Conn.Connection)
+                    Dim CreateResponse As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(CMD, Conn.Connection)
+                    If Not CreateResponse.Success Then
+                        Context.Success = CreateResponse.Success
+                        Context.ErrorContext = CreateResponse.ErrorContext
+                        Return Context
+                    End If
                 Next
 
                 ' False tells the caller the table was created here and holds no rows. True means
@@ -168,8 +173,8 @@ Public Class EventDelegateExtraProxy
 
                                 ' Each model is an upsert: a select by key decides between update
                                 ' and insert. The first failing statement sets Success to False
-                                ' and stops the loop, but the commit below still runs, so rows
-                                ' written earlier in the batch are kept.
+                                ' and returns before the commit, so disposing the transaction
+                                ' rolls back rows written earlier in the batch.
                                 For Each EventDelegateExtraModel As EventDelegateExtraModel In EventDelegateExtraModels
                                     Dim RecExists As Boolean = False
                                     ' The three commands are reused for the whole batch, so
@@ -191,7 +196,7 @@ Public Class EventDelegateExtraProxy
                                         context.Success = False
                                         context.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                         context.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(VerifyCMD)
-                                        Exit For
+                                        Return context
                                     End Try
 
                                     If RecExists = True Then
@@ -216,7 +221,7 @@ Public Class EventDelegateExtraProxy
                                             UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                         Else
                                             UpdateCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                            UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", EventDelegateExtraModel.LastSyncDateTime)
+                                            UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", EventDelegateExtraModel.LastSyncDateTime))
                                         End If
 
                                         Try
@@ -225,7 +230,7 @@ Public Class EventDelegateExtraProxy
                                             context.Success = False
                                             context.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             context.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(UpdateCMD)
-                                            Exit For
+                                            Return context
                                         End Try
 
 
@@ -243,7 +248,7 @@ Public Class EventDelegateExtraProxy
                                             InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                             InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                         Else
-                                            InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                            InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", EventDelegateExtraModel.LastSyncDateTime))
                                         End If
 
@@ -253,7 +258,7 @@ Public Class EventDelegateExtraProxy
                                             context.Success = False
                                             context.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             context.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCMD)
-                                            Exit For
+                                            Return context
                                         End Try
 
                                     End If
@@ -267,6 +272,7 @@ Public Class EventDelegateExtraProxy
                     context.Success = False
                     context.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     context.ErrorContext.AdditionalInformation = "Connection String : " & Conn.Connection.ConnectionString
+                    Return context
                 End Try
                 myTransaction.Commit()
             End Using
@@ -514,17 +520,17 @@ Public Class EventDelegateExtraProxy
     End Function
 
     Public Async Function GetEventDelegateExtraModelListByEventDelegateAsync(EventDelegate As Guid) As Task(Of ServerModelListReplyContext(Of EventDelegateExtraModel))
-        Dim params = $"EventDelegate={EventDelegate}		"
+        Dim params = $"EventDelegate={EventDelegate}"
         Return Await GetModelListAsync(Of EventDelegateExtraModel)("EventDelegateExtra/GetEventDelegateExtraModelListByEventDelegate", params).ConfigureAwait(False)
     End Function
 
     Public Async Function GetEventDelegateExtraModelListByEventExtraAsync(EventExtra As Guid) As Task(Of ServerModelListReplyContext(Of EventDelegateExtraModel))
-        Dim params = $"EventExtra={EventExtra}		"
+        Dim params = $"EventExtra={EventExtra}"
         Return Await GetModelListAsync(Of EventDelegateExtraModel)("EventDelegateExtra/GetEventDelegateExtraModelListByEventExtra", params).ConfigureAwait(False)
     End Function
 
     Public Async Function GetEventDelegateExtraModelListByVATCodeAsync(VATCode As Guid) As Task(Of ServerModelListReplyContext(Of EventDelegateExtraModel))
-        Dim params = $"VATCode={VATCode}		"
+        Dim params = $"VATCode={VATCode}"
         Return Await GetModelListAsync(Of EventDelegateExtraModel)("EventDelegateExtra/GetEventDelegateExtraModelListByVATCode", params).ConfigureAwait(False)
     End Function
 
