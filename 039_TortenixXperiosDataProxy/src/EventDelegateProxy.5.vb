@@ -12,7 +12,7 @@ Partial Public Class EventDelegateProxy
     ''' Writes every model to the local table in one transaction, updating rows whose
     ''' EventDelegate key already exists and inserting the rest. RecordInSync True stamps rows
     ''' as just synchronised. False stamps them as locally modified so they still count as
-    ''' pending. A failed lookup or update returns at once without committing, so the
+    ''' pending. Any failure returns at once without committing, so the
     ''' transaction is rolled back on dispose and none of the batch's earlier writes are kept.
     ''' </summary>
     Public Async Function UpdateEventDelegateListToSyncAsync(RecordInSync As Boolean, EventDelegateModels As List(Of EventDelegateModel)) As Task(Of ServerReplyContext)
@@ -144,7 +144,7 @@ Partial Public Class EventDelegateProxy
                                     ' the model's own LastSyncDateTime, so the previous sync
                                     ' time survives the edit.
                                     _updateCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    _updateCMD.Parameters.AddWithValue("@LastSyncDateTime", EventDelegateModel.LastSyncDateTime)
+                                    _updateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", EventDelegateModel.LastSyncDateTime))
                                 End If
 
                                 ' The reply's Success flag is not touched on this path, so
@@ -214,7 +214,7 @@ Partial Public Class EventDelegateProxy
                                     _insertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     _insertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    _insertCMD.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    _insertCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     _insertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", EventDelegateModel.LastSyncDateTime))
                                 End If
 
@@ -223,7 +223,7 @@ Partial Public Class EventDelegateProxy
                                 _reply.Success = False
                                 _reply.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                 _reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(_insertCMD)
-                                Exit For
+                                Return _reply
                             End Try
                         End If
                     Next
@@ -233,6 +233,7 @@ Partial Public Class EventDelegateProxy
                     _reply.Success = False
                     _reply.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                     _reply.ErrorContext.AdditionalInformation = "Connection String : " & de.Connection.ConnectionString
+                    Return _reply
                 End Try
                 DbTrans.Commit()
             End Using
