@@ -62,6 +62,11 @@ Public Class EventExtraProxy
                 Dim SQLList As List(Of String) = EventExtraModel.GetCreateSQLite(UseMasterDatabase)
                 For Each Statetment In SQLList
                     Dim CreateTableReply = LocalDatabase.ExecuteLocalSQL(Statetment, dbc.Connection)
+                    If Not CreateTableReply.Success Then
+                        sReply.Success = False
+                        sReply.ErrorContext = CreateTableReply.ErrorContext
+                        Return sReply
+                    End If
                 Next
                 ' False tells the caller the table was just created or rebuilt. True means it
                 ' already existed at the current version.
@@ -155,15 +160,15 @@ Public Class EventExtraProxy
             Using DbTransaction = dbc.Connection.BeginTransaction(True)
                 ' The three commands are built once and reused for every model. Only their
                 ' parameters change per row.
-                Dim CheckRecordExistsCommand As New SqliteCommand("Select [EventExtra] from " & TableName & " where EventExtra = @EventExtra", dbc.Connection, DbTransaction)
+                Using CheckRecordExistsCommand As New SqliteCommand("Select [EventExtra] from " & TableName & " where EventExtra = @EventExtra", dbc.Connection, DbTransaction)
                 CheckRecordExistsCommand.CommandType = CommandType.Text
 
-                Dim UpdateCommand As New SqliteCommand("Update " & TableName & " Set [EventExtra] = @EventExtra,[EventExtraDsc] = @EventExtraDsc,[EventExtraInfo] = @EventExtraInfo,[EventID] = @EventID,[EventExtraTags] = @EventExtraTags,[EventExtraFee] = @EventExtraFee,[LedgerCode] = @LedgerCode,[VATCode] = @VATCode,[SelectionGroup] = @SelectionGroup,[Capacity] = @Capacity,[Position] = @Position,[ModifiedDateTime] = @ModifiedDateTime, [LastSyncDateTime] = @LastSyncDateTime Where  [EventExtra]= @EventExtra", dbc.Connection, DbTransaction)
+                Using UpdateCommand As New SqliteCommand("Update " & TableName & " Set [EventExtra] = @EventExtra,[EventExtraDsc] = @EventExtraDsc,[EventExtraInfo] = @EventExtraInfo,[EventID] = @EventID,[EventExtraTags] = @EventExtraTags,[EventExtraFee] = @EventExtraFee,[LedgerCode] = @LedgerCode,[VATCode] = @VATCode,[SelectionGroup] = @SelectionGroup,[Capacity] = @Capacity,[Position] = @Position,[ModifiedDateTime] = @ModifiedDateTime, [LastSyncDateTime] = @LastSyncDateTime Where  [EventExtra]= @EventExtra", dbc.Connection, DbTransaction)
                 UpdateCommand.CommandType = CommandType.Text
 
                 ' New rows are inserted with RecordDeleted = 0 so EventExtraLookupAsync, which
                 ' filters on that flag, returns them.
-                Dim InsertCommand As New SqliteCommand("Insert into " & TableName & "([EventExtra],[EventExtraDsc],[EventExtraInfo],[EventID],[EventExtraTags],[EventExtraFee],[LedgerCode],[VATCode],[SelectionGroup],[Capacity],[Position],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted]) values (@EventExtra,@EventExtraDsc,@EventExtraInfo,@EventID,@EventExtraTags,@EventExtraFee,@LedgerCode,@VATCode,@SelectionGroup,@Capacity,@Position,@ModifiedDateTime,@LastSyncDateTime,0)", dbc.Connection, DbTransaction)
+                Using InsertCommand As New SqliteCommand("Insert into " & TableName & "([EventExtra],[EventExtraDsc],[EventExtraInfo],[EventID],[EventExtraTags],[EventExtraFee],[LedgerCode],[VATCode],[SelectionGroup],[Capacity],[Position],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted]) values (@EventExtra,@EventExtraDsc,@EventExtraInfo,@EventID,@EventExtraTags,@EventExtraFee,@LedgerCode,@VATCode,@SelectionGroup,@Capacity,@Position,@ModifiedDateTime,@LastSyncDateTime,0)", dbc.Connection, DbTransaction)
                 InsertCommand.CommandType = CommandType.Text
 
                 Try
@@ -217,7 +222,7 @@ Public Class EventExtraProxy
                                     UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
                                 Await UpdateCommand.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -245,7 +250,7 @@ Public Class EventExtraProxy
                                     InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
                                     InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", System.DateTime.Now)
+                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
                                 Await InsertCommand.ExecuteNonQueryAsync()
@@ -253,7 +258,7 @@ Public Class EventExtraProxy
                                 LocalServerReply.Success = False
                                 LocalServerReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
                                 LocalServerReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCommand)
-                                Exit For
+                                Return LocalServerReply
                             End Try
                         End If
                     Next
@@ -261,7 +266,11 @@ Public Class EventExtraProxy
                     LocalServerReply.Success = False
                     LocalServerReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
                     LocalServerReply.ErrorContext.AdditionalInformation = "Connection String : " & dbc.Connection.ConnectionString
+                    Return LocalServerReply
                 End Try
+                End Using
+                End Using
+                End Using
                 DbTransaction.Commit()
             End Using
         End Using
@@ -478,21 +487,21 @@ Public Class EventExtraProxy
 
     ' GetEventExtraModelListByEventID - Return list filtered by EventID
     Async Function GetEventExtraModelListByEventIDAsync(ByVal EventID As Guid) As Task(Of ServerModelListReplyContext(Of EventExtraModel))
-        Dim prms = String.Format("EventID={0}" & vbTab & vbTab, EventID)
+        Dim prms = String.Format("EventID={0}", EventID)
         Dim rc = Await GetModelListAsync(Of EventExtraModel)("EventExtra/GetEventExtraModelListByEventID", prms).ConfigureAwait(False)
         Return rc
     End Function
 
     ' GetEventExtraModelListByLedgerCode - Return list filtered by LedgerCode
     Async Function GetEventExtraModelListByLedgerCodeAsync(ByVal LedgerCode As Guid) As Task(Of ServerModelListReplyContext(Of EventExtraModel))
-        Dim prms = String.Format("LedgerCode={0}" & vbTab & vbTab, LedgerCode)
+        Dim prms = String.Format("LedgerCode={0}", LedgerCode)
         Dim rc = Await GetModelListAsync(Of EventExtraModel)("EventExtra/GetEventExtraModelListByLedgerCode", prms).ConfigureAwait(False)
         Return rc
     End Function
 
     ' GetEventExtraModelListByVATCode - Return list filtered by VATCode
     Async Function GetEventExtraModelListByVATCodeAsync(ByVal VATCode As Guid) As Task(Of ServerModelListReplyContext(Of EventExtraModel))
-        Dim prms = String.Format("VATCode={0}" & vbTab & vbTab, VATCode)
+        Dim prms = String.Format("VATCode={0}", VATCode)
         Dim rc = Await GetModelListAsync(Of EventExtraModel)("EventExtra/GetEventExtraModelListByVATCode", prms).ConfigureAwait(False)
         Return rc
     End Function
