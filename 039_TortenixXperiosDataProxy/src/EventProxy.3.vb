@@ -19,13 +19,13 @@ Partial Public Class EventProxy
 #End Region
 
     Public Async Function GetEventModelListByVATCodeAsync(VATCode as Guid, EventDependantsMask as Integer) As Task(Of ServerModelListReplyContext(Of Tortenix.Xperios.Models.EventModel))
-        Dim Querystring = $"VATCode={VATCode}&EventDependantsMask={EventDependantsMask}		"
+        Dim Querystring = $"VATCode={VATCode}&EventDependantsMask={EventDependantsMask}"
         Return Await GetModelListAsync(Of Tortenix.Xperios.Models.EventModel)("Event/GetEventModelListByVATCode", Querystring).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetEventModelListByEventCodeAsync(EventCode as String, EventDependantsMask as Integer) As Task(Of ServerModelListReplyContext(Of Tortenix.Xperios.Models.EventModel))
-        Dim Querystring = $"EventCode={EventCode}&EventDependantsMask={EventDependantsMask}"
+        Dim Querystring = $"EventCode={Uri.EscapeDataString(If(EventCode, String.Empty))}&EventDependantsMask={EventDependantsMask}"
         Return Await GetModelListAsync(Of Tortenix.Xperios.Models.EventModel)("Event/GetEventModelListByEventCode", Querystring).ConfigureAwait(False)
 
     End Function
@@ -73,7 +73,7 @@ Partial Public Class EventProxy
         ' A single model is wrapped in a one-item list so the list method handles both cases.
         Return Await UpdateEventListToSyncAsync( RecordInSync , 
             New List(Of Tortenix.Xperios.Models.EventModel) From { EventModel }
-         )
+         ).ConfigureAwait(False)
 
     End Function
 
