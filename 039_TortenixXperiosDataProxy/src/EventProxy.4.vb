@@ -135,7 +135,7 @@ Partial Public Class EventProxy
                                     UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", ActivityRecord.LastSyncDateTime)
+                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ActivityRecord.LastSyncDateTime))
                                 End If
                                 ' The affected row count is not checked. The earlier lookup in the
                                 ' same transaction is what ensures the row exists.
@@ -208,7 +208,7 @@ Partial Public Class EventProxy
                                     InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ActivityRecord.LastSyncDateTime))
                                 End If
                                 Await InsertCommand.ExecuteNonQueryAsync
@@ -216,9 +216,8 @@ Partial Public Class EventProxy
                                 Response.Success = False
                                 Response.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                 Response.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCommand)
-                                ' Exit For leaves the loop without Return, so execution continues
-                                ' to the Commit below.
-                                Exit For
+                                ' Returning here skips Commit, as in the lookup failure above.
+                                Return Response
                             End Try
                         End If
                     Next
@@ -228,6 +227,7 @@ Partial Public Class EventProxy
                     Response.Success = False
                     Response.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                     Response.ErrorContext.AdditionalInformation = "Connection String : " & Source.Connection.ConnectionString
+                    Return Response
                 End Try
                 ' Every path that does not Return reaches this Commit. The Return paths above
                 ' leave the transaction uncommitted when it is disposed.
