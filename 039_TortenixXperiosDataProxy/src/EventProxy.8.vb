@@ -17,12 +17,13 @@ Partial Public Class EventProxy
     Public Async Function EventNextCodeAsync() As Task(Of ServerReplyContext)
 
         Dim vResult As New ServerReplyContext
+        Dim vTableDescriptor As String = If(Me.UseMasterDatabase, "tblEventMaster", "tblEvent")
         Using vConnection As New DatabaseConnection
             ' Takes the part of each code before its first hyphen as a number and adds 1 to the
             ' highest. Codes without a hyphen are ignored, and with none found it starts from
             ' 1000000. Example: "1000123-A" and "1000200-B" give 1000201; an empty table gives
             ' 1000001.
-            Using vCommand As New SqliteCommand($"select ifnull(max(Cast(substr(EventCode,1,instr(EventCode,'-')-1) as decimal)),1000000)+1 from tblEvent where EventCode like '%-%'", vConnection.Connection)
+            Using vCommand As New SqliteCommand($"select ifnull(max(Cast(substr(EventCode,1,instr(EventCode,'-')-1) as decimal)),1000000)+1 from {vTableDescriptor} where EventCode like '%-%'", vConnection.Connection)
                 Try
                     vCommand.CommandType = Data.CommandType.Text
                     Dim vNextCode = Await vCommand.ExecuteScalarAsync()
@@ -61,14 +62,14 @@ Partial Public Class EventProxy
 
     Public Async Function GetEventModelListByAcademicYearAsync(AcademicYear As Guid, EventDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of EventModel))
 
-        Dim vParameters = $"AcademicYear={AcademicYear}&EventDependantsMask={EventDependantsMask}		"
+        Dim vParameters = $"AcademicYear={AcademicYear}&EventDependantsMask={EventDependantsMask}"
         Return Await Me.GetModelListAsync(Of EventModel)("Event/GetEventModelListByAcademicYear", vParameters).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetEventModelListByActivityCancelReasonAsync(ActivityCancelReason As Guid, EventDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of EventModel))
 
-        Dim vParameters = $"ActivityCancelReason={ActivityCancelReason}&EventDependantsMask={EventDependantsMask}		"
+        Dim vParameters = $"ActivityCancelReason={ActivityCancelReason}&EventDependantsMask={EventDependantsMask}"
         Return Await Me.GetModelListAsync(Of EventModel)("Event/GetEventModelListByActivityCancelReason", vParameters).ConfigureAwait(False)
 
     End Function
