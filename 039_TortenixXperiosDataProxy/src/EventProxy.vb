@@ -69,7 +69,12 @@ Partial Public Class EventProxy
 
                 Dim SQL As List(Of String) = Models.EventModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each s As String In SQL
-                    LocalDatabase.ExecuteLocalSQL(s, SQLC.Connection)
+                    Dim CreateRes = LocalDatabase.ExecuteLocalSQL(s, SQLC.Connection)
+                    If Not CreateRes.Success Then
+                        ReturnVal.Success = False
+                        ReturnVal.ErrorContext = CreateRes.ErrorContext
+                        Return ReturnVal
+                    End If
                 Next
 
                 ' False tells the caller the table was rebuilt during this call rather than found
@@ -168,17 +173,17 @@ Partial Public Class EventProxy
 
 
     Public Async Function GetEventModelListByActivityLevelAsync(ActivityLevel As Guid, EventDependantsMask As Integer) As Task(Of Core.ServerModelListReplyContext(Of Models.EventModel))
-        Dim querytoken As String = $"ActivityLevel={ActivityLevel}&EventDependantsMask={EventDependantsMask}		"
+        Dim querytoken As String = $"ActivityLevel={ActivityLevel}&EventDependantsMask={EventDependantsMask}"
         Return Await GetModelListAsync(Of Models.EventModel)("Event/GetEventModelListByActivityLevel", querytoken).ConfigureAwait(False)
     End Function
 
     Public Async Function GetEventModelListByActivitySectionAsync(ActivitySection As Guid, EventDependantsMask As Integer) As Task(Of Core.ServerModelListReplyContext(Of Models.EventModel))
-        Dim querytoken As String = $"ActivitySection={ActivitySection}&EventDependantsMask={EventDependantsMask}		"
+        Dim querytoken As String = $"ActivitySection={ActivitySection}&EventDependantsMask={EventDependantsMask}"
         Return Await GetModelListAsync(Of Models.EventModel)("Event/GetEventModelListByActivitySection", querytoken).ConfigureAwait(False)
     End Function
 
     Public Async Function GetEventModelListByCentreIDAsync(CentreID As Guid, EventDependantsMask As Integer) As Task(Of Core.ServerModelListReplyContext(Of Models.EventModel))
-        Dim querytoken As String = $"CentreID={CentreID}&EventDependantsMask={EventDependantsMask}		"
+        Dim querytoken As String = $"CentreID={CentreID}&EventDependantsMask={EventDependantsMask}"
         Return Await GetModelListAsync(Of Models.EventModel)("Event/GetEventModelListByCentreID", querytoken).ConfigureAwait(False)
     End Function
 
