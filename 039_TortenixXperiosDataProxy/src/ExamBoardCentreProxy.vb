@@ -40,8 +40,8 @@ Public Class ExamBoardCentreProxy
 #Region "Local Database"
     ''' <summary>
     ''' Returns True when the table already exists at CurrentTableVersion and False when it was
-    ''' created in this call. A failed version lookup, existence check or drop returns a failed
-    ''' reply instead.
+    ''' created in this call. A failed version lookup, existence check, drop or create returns a
+    ''' failed reply instead.
     ''' </summary>
     Public Function ValidateLocalTable() As ServerObjectReplyContext(Of Boolean)
         Dim lReply = New ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
@@ -79,10 +79,12 @@ Public Class ExamBoardCentreProxy
 
                 Dim lArrayReply As List(Of String) = ExamBoardCentreModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sql As String In lArrayReply
-                    ' The reply from each create statement is not inspected, so the method
-                    ' still returns success with ReplyObject False whatever these statements
-                    ' do.
-                    LocalDatabase.ExecuteLocalSQL(sql, conn.Connection)
+                    Dim lCreateReply = LocalDatabase.ExecuteLocalSQL(sql, conn.Connection)
+                    If Not lCreateReply.Success Then
+                        lReply.Success = False
+                        lReply.ErrorContext = lCreateReply.ErrorContext
+                        Return lReply
+                    End If
                 Next
 
                 lReply.ReplyObject = False
@@ -186,7 +188,7 @@ Public Class ExamBoardCentreProxy
                                     sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     sqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                    sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
                                 Await sqlUpdate.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -208,7 +210,7 @@ Public Class ExamBoardCentreProxy
                                     sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
                                 Await sqlInsert.ExecuteNonQueryAsync()
@@ -216,10 +218,9 @@ Public Class ExamBoardCentreProxy
                                 lreply.Success = False
                                 lreply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod().ToString())
                                 lreply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlInsert)
-                                ' An insert failure leaves the loop but still reaches the
-                                ' Commit below, so rows written earlier in this batch are kept
-                                ' while the reply reports failure.
-                                Exit For
+                                ' As with the select failure, this return leaves the
+                                ' transaction uncommitted, so the whole batch is rolled back.
+                                Return lreply
                             End Try
 
                         End If
@@ -229,9 +230,12 @@ Public Class ExamBoardCentreProxy
                     lreply.Success = False
                     lreply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod().ToString())
                     lreply.ErrorContext.AdditionalInformation = "Connection String : " & conn.Connection.ConnectionString
+                    Return lreply
+                Finally
+                    sqlSelect.Dispose()
+                    sqlUpdate.Dispose()
+                    sqlInsert.Dispose()
                 End Try
-                ' Commit is reached after the outer catch as well, so anything already
-                ' executed before an unexpected exception is kept.
                 lcheck.Commit()
             End Using
         End Using
@@ -438,7 +442,7 @@ Public Class ExamBoardCentreProxy
 
 #Region "GET LIST BY"
     Public Async Function GetExamBoardCentreModelListByExamBoardAsync(ExamBoard As Guid) As Task(Of ServerModelListReplyContext(Of ExamBoardCentreModel))
-        Dim sCriteria As String = String.Format("ExamBoard={0}" & vbTab & vbTab, ExamBoard)
+        Dim sCriteria As String = String.Format("ExamBoard={0}", ExamBoard)
         Dim lret = Await GetModelListAsync(Of ExamBoardCentreModel)("ExamBoardCentre/GetExamBoardCentreModelListByExamBoard", sCriteria).ConfigureAwait(False)
         Return lret
     End Function
