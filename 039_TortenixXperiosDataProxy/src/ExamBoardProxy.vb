@@ -88,7 +88,12 @@ Partial Public Class ExamBoardProxy
 				End If
 				Dim CreateSQL = ExamBoardModel.GetCreateSQLite(UseMasterDatabase)
 				For Each SQL In CreateSQL
-					LocalDatabase.ExecuteLocalSQL(SQL, dbConn.Connection)
+					Dim CreateReply = LocalDatabase.ExecuteLocalSQL(SQL, dbConn.Connection)
+					If Not CreateReply.Success Then
+						ret.Success = False
+						ret.ErrorContext = CreateReply.ErrorContext
+						Return (ret)
+					End If
 				Next
 				ret.ReplyObject = False
 			End If
@@ -206,7 +211,7 @@ Partial Public Class ExamBoardProxy
 												dbInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 											Else
 												dbInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-												dbInsert.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+												dbInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
 											End If
 											Await dbInsert.ExecuteNonQueryAsync
 										Catch ex As Exception
@@ -227,7 +232,7 @@ Partial Public Class ExamBoardProxy
 												dbUpdate.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 												dbUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 											Else
-												dbUpdate.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+												dbUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 												dbUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
 											End If
 											Await dbUpdate.ExecuteNonQueryAsync
@@ -235,7 +240,7 @@ Partial Public Class ExamBoardProxy
 											ret.Success = False
 											ret.ErrorContext = GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
 											ret.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(dbUpdate)
-											Exit For
+											Return (ret)
 										End Try
 									End If
 								Next
@@ -247,6 +252,7 @@ Partial Public Class ExamBoardProxy
 					ret.Success = False
 					ret.ErrorContext = GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
 					ret.ErrorContext.AdditionalInformation = "Connection String : " + dbConn.Connection.ConnectionString
+					Return (ret)
 				End Try
 				dbTrans.Commit()
 			End Using
