@@ -82,11 +82,16 @@ Public Class ExamRecordProxy
 
                 Dim CreateStatements As List(Of String) = ExamRecordModel.GetCreateSQLite(UseMasterDatabase)
                 For Each createStatement In CreateStatements
-                    LocalDatabase.ExecuteLocalSQL(createStatement, Conn.Connection)
+                    Dim createResult = LocalDatabase.ExecuteLocalSQL(createStatement, Conn.Connection)
+                    If createResult.Success = False Then
+                        result.Success = False
+                        result.ErrorContext = createResult.ErrorContext
+                        Return result
+                    End If
                 Next
                 ' ReplyObject False tells the caller the table was just created and is empty. True
                 ' means an existing version 2 table was kept. Failures of the version or existence
-                ' checks return early instead, with Success False.
+                ' checks, the drop or a create statement return early instead, with Success False.
                 result.ReplyObject = False
 
             End If
@@ -133,42 +138,40 @@ Public Class ExamRecordProxy
     End Function
 
     Public Async Function SelectByPupilAsync(PupilID As Guid) As Task(Of ServerModelListReplyContext(Of ExamRecord_SelectByPupilModel))
-        ' Unlike the GetExamRecordModelListBy methods, this search has no trailing tab characters.
         Dim rSearch As String = $"PupilID={PupilID}"
         Return Await GetModelListAsync(Of ExamRecord_SelectByPupilModel)("ExamRecord/SelectByPupil", rSearch).ConfigureAwait(False)
     End Function
 
     Public Async Function GetExamRecordModelListByExamBoardSubjectAsync(ExamBoardSubject As Guid) As Task(Of ServerModelListReplyContext(Of ExamRecordModel))
-        ' The search is the field name, an equals sign, the GUID in its default hyphenated form
-        ' and two trailing tab characters, for example
-        ' "ExamBoardSubject=xxxxxxxx-xxxx-xxxx-xxxx-xxxxxxxxxxxx" followed by two tabs. The other
+        ' The search is the field name, an equals sign and the GUID in its default hyphenated
+        ' form, for example "ExamBoardSubject=xxxxxxxx-xxxx-xxxx-xxxx-xxxxxxxxxxxx". The other
         ' GetExamRecordModelListBy methods use the same layout.
-        Dim rSearch As String = $"ExamBoardSubject={ExamBoardSubject}{vbTab}{vbTab}"
+        Dim rSearch As String = $"ExamBoardSubject={ExamBoardSubject}"
         Return Await GetModelListAsync(Of ExamRecordModel)("ExamRecord/GetExamRecordModelListByExamBoardSubject", rSearch).ConfigureAwait(False)
     End Function
 
     Public Async Function GetExamRecordModelListByGroupMemberIDAsync(GroupMemberID As Guid) As Task(Of ServerModelListReplyContext(Of ExamRecordModel))
-        Dim rSearch As String = $"GroupMemberID={GroupMemberID}{vbTab}{vbTab}"
+        Dim rSearch As String = $"GroupMemberID={GroupMemberID}"
         Return Await GetModelListAsync(Of ExamRecordModel)("ExamRecord/GetExamRecordModelListByGroupMemberID", rSearch).ConfigureAwait(False)
     End Function
 
     Public Async Function GetExamRecordModelListByPupilIDAsync(PupilID As Guid) As Task(Of ServerModelListReplyContext(Of ExamRecordModel))
-        Dim rSearch As String = $"PupilID={PupilID}{vbTab}{vbTab}"
+        Dim rSearch As String = $"PupilID={PupilID}"
         Return Await GetModelListAsync(Of ExamRecordModel)("ExamRecord/GetExamRecordModelListByPupilID", rSearch).ConfigureAwait(False)
     End Function
 
     Public Async Function GetExamRecordModelListBySubjectAsync(Subject As Guid) As Task(Of ServerModelListReplyContext(Of ExamRecordModel))
-        Dim rSearch As String = $"Subject={Subject}{vbTab}{vbTab}"
+        Dim rSearch As String = $"Subject={Subject}"
         Return Await GetModelListAsync(Of ExamRecordModel)("ExamRecord/GetExamRecordModelListBySubject", rSearch).ConfigureAwait(False)
     End Function
 
     Public Async Function GetExamRecordModelListByTeacherIDAsync(TeacherID As Guid) As Task(Of ServerModelListReplyContext(Of ExamRecordModel))
-        Dim rSearch As String = $"TeacherID={TeacherID}{vbTab}{vbTab}"
+        Dim rSearch As String = $"TeacherID={TeacherID}"
         Return Await GetModelListAsync(Of ExamRecordModel)("ExamRecord/GetExamRecordModelListByTeacherID", rSearch).ConfigureAwait(False)
     End Function
 
     Public Async Function GetExamRecordModelListByTuitionApplicantAsync(TuitionApplicant As Guid) As Task(Of ServerModelListReplyContext(Of ExamRecordModel))
-        Dim rSearch As String = $"TuitionApplicant={TuitionApplicant}{vbTab}{vbTab}"
+        Dim rSearch As String = $"TuitionApplicant={TuitionApplicant}"
         Return Await GetModelListAsync(Of ExamRecordModel)("ExamRecord/GetExamRecordModelListByTuitionApplicant", rSearch).ConfigureAwait(False)
     End Function
 
@@ -322,7 +325,7 @@ Public Class ExamRecordProxy
                                         .Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     Else
                                         .Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                        .Parameters.AddWithValue("@LastSyncDateTime", ExamRecord.LastSyncDateTime)
+                                        .Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ExamRecord.LastSyncDateTime))
                                     End If
                                     Await .ExecuteNonQueryAsync()
                                 Catch ex As Exception
@@ -358,7 +361,7 @@ Public Class ExamRecordProxy
                                         .Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                         .Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     Else
-                                        .Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                        .Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                         .Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ExamRecord.LastSyncDateTime))
                                     End If
 
@@ -367,7 +370,7 @@ Public Class ExamRecordProxy
                                     result.Success = False
                                     result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                     result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertRecordCommand)
-                                    Exit For
+                                    Return result
                                 End Try
                             End With
                         End If
@@ -378,6 +381,7 @@ Public Class ExamRecordProxy
                     ' Errors outside the per-command handlers record the connection string rather
                     ' than the command text.
                     result.ErrorContext.AdditionalInformation = "Connection String : " & Conn.Connection.ConnectionString
+                    Return result
                 End Try
                 Transaction.Commit()
             End Using
@@ -622,8 +626,7 @@ Public Class ExamRecordProxy
     End Function
 
     Public Async Function GetExamRecordModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of ExamRecordModel))
-        ' With the defaults this gives "IncludeArchive=False&Offset=0&Take=10000". It uses &
-        ' separators, unlike the tab-suffixed searches by related item.
+        ' With the defaults this gives "IncludeArchive=False&Offset=0&Take=10000".
         Dim rSearch As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
         Return Await GetModelListAsync(Of ExamRecordModel)("ExamRecord/GetExamRecordModelList", rSearch).ConfigureAwait(False)
     End Function
@@ -634,22 +637,22 @@ Public Class ExamRecordProxy
     End Function
 
     Public Async Function GetExamRecordModelListByActivityAsync(Activity As Guid) As Task(Of ServerModelListReplyContext(Of ExamRecordModel))
-        Dim rSearch As String = $"Activity={Activity}{vbTab}{vbTab}"
+        Dim rSearch As String = $"Activity={Activity}"
         Return Await GetModelListAsync(Of ExamRecordModel)("ExamRecord/GetExamRecordModelListByActivity", rSearch).ConfigureAwait(False)
     End Function
 
     Public Async Function GetExamRecordModelListByExamBoardAsync(ExamBoard As Guid) As Task(Of ServerModelListReplyContext(Of ExamRecordModel))
-        Dim rSearch As String = $"ExamBoard={ExamBoard}{vbTab}{vbTab}"
+        Dim rSearch As String = $"ExamBoard={ExamBoard}"
         Return Await GetModelListAsync(Of ExamRecordModel)("ExamRecord/GetExamRecordModelListByExamBoard", rSearch).ConfigureAwait(False)
     End Function
 
     Public Async Function GetExamRecordModelListByExamBoardGradeAsync(ExamBoardGrade As Guid) As Task(Of ServerModelListReplyContext(Of ExamRecordModel))
-        Dim rSearch As String = $"ExamBoardGrade={ExamBoardGrade}{vbTab}{vbTab}"
+        Dim rSearch As String = $"ExamBoardGrade={ExamBoardGrade}"
         Return Await GetModelListAsync(Of ExamRecordModel)("ExamRecord/GetExamRecordModelListByExamBoardGrade", rSearch).ConfigureAwait(False)
     End Function
 
     Public Async Function GetExamRecordModelListByExamSessionApplicantAsync(ExamSessionApplicant As Guid) As Task(Of ServerModelListReplyContext(Of ExamRecordModel))
-        Dim rSearch As String = $"ExamSessionApplicant={ExamSessionApplicant}{vbTab}{vbTab}"
+        Dim rSearch As String = $"ExamSessionApplicant={ExamSessionApplicant}"
         Return Await GetModelListAsync(Of ExamRecordModel)("ExamRecord/GetExamRecordModelListByExamSessionApplicant", rSearch).ConfigureAwait(False)
     End Function
 
