@@ -144,7 +144,7 @@ Partial Public Class ExamSessionApplicantProxy
                                     sqlUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     sqlUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    sqlUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", mdl.LastSyncDateTime)
+                                    sqlUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{mdl.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
                                 Await sqlUpdateCommand.ExecuteNonQueryAsync
@@ -213,7 +213,7 @@ Partial Public Class ExamSessionApplicantProxy
                                     sqlInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     sqlInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    sqlInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    sqlInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     sqlInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{mdl.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await sqlInsertCommand.ExecuteNonQueryAsync
@@ -221,7 +221,7 @@ Partial Public Class ExamSessionApplicantProxy
                                 reply.Success = False
                                 reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlInsertCommand)
-                                Exit For
+                                Return reply
                             End Try
                         End If
                     Next
@@ -232,6 +232,7 @@ Partial Public Class ExamSessionApplicantProxy
                     reply.Success = False
                     reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     reply.ErrorContext.AdditionalInformation = "Connection String : " & CurrentDBL.Connection.ConnectionString
+                    Return reply
                 End Try
                 transaction.Commit()
             End Using
