@@ -88,7 +88,12 @@ Partial Public Class ExamSessionApplicantProxy
 				Dim cSQL As List(Of String) = ExamSessionApplicantModel.GetCreateSQLite(Me.UseMasterDatabase)
 
 				For Each s In cSQL
-					LocalDatabase.ExecuteLocalSQL(s, db.Connection)
+					Dim srcreate = LocalDatabase.ExecuteLocalSQL(s, db.Connection)
+					If Not srcreate.Success Then
+						_rp.Success = False
+						_rp.ErrorContext = srcreate.ErrorContext
+						Return _rp
+					End If
 				Next
 
 				_rp.ReplyObject = False
@@ -252,7 +257,7 @@ Partial Public Class ExamSessionApplicantProxy
 	End Function
 
 	Public Async Function GetExamSessionApplicantModelListByDebtorAsync(Debtor As Guid) As Task(Of ServerModelListReplyContext(Of Tortenix.Xperios.Models.ExamSessionApplicantModel))
-		Dim qry = $"Debtor={Debtor}		"
+		Dim qry = $"Debtor={Debtor}"
 		Return Await Me.GetModelListAsync(Of Tortenix.Xperios.Models.ExamSessionApplicantModel)("ExamSessionApplicant/GetExamSessionApplicantModelListByDebtor", qry).ConfigureAwait(False)
 	End Function
 
