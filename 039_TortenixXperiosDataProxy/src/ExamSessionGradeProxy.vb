@@ -57,7 +57,11 @@ Public Class ExamSessionGradeProxy
 				End If
 				Dim sqLiteCreateSQL As List(Of String) = ExamSessionGradeModel.GetCreateSQLite(Me.UseMasterDatabase)
 				For Each createSQL As String In sqLiteCreateSQL
-					LocalDatabase.ExecuteLocalSQL(createSQL, cnn.Connection)
+					Dim createReply = LocalDatabase.ExecuteLocalSQL(createSQL, cnn.Connection)
+					If Not createReply.Success Then
+						replyContext.Success = False : replyContext.ErrorContext = createReply.ErrorContext
+						Return replyContext
+					End If
 				Next
 				' False tells the caller the table was just created empty and has to be refilled.
 				replyContext.ReplyObject = False ' need to refresh cache
@@ -167,7 +171,7 @@ Public Class ExamSessionGradeProxy
 								updateSQLiteCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 							Else
 								updateSQLiteCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-								updateSQLiteCmd.Parameters.AddWithValue("@LastSyncDateTime", gradeModel.LastSyncDateTime)
+								updateSQLiteCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", gradeModel.LastSyncDateTime))
 							End If
 							Try
 								Await updateSQLiteCmd.ExecuteNonQueryAsync()
@@ -189,7 +193,7 @@ Public Class ExamSessionGradeProxy
 								insertSQLiteCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 								insertSQLiteCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 							Else
-								insertSQLiteCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+								insertSQLiteCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 								insertSQLiteCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", gradeModel.LastSyncDateTime))
 							End If
 							Try
@@ -198,20 +202,20 @@ Public Class ExamSessionGradeProxy
 								replyContext.Success = False
 								replyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
 								replyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertSQLiteCmd)
-								' An insert failure only leaves the loop, so the commit further
-								' down still keeps every row written before it. Check and update
-								' failures return early instead, and disposing the uncommitted
-								' transaction rolls back the whole batch.
-								Exit For
+								' As with the check and update failures, returning skips the
+								' commit, and disposing the uncommitted transaction rolls back
+								' the whole batch.
+								Return replyContext
 							End Try
 						End If
 					Next
 				Catch ex As Exception
 					replyContext.Success = False
 					replyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
-					' After an unexpected error the transaction is still committed below, so any
-					' rows already written are kept.
+					' After an unexpected error the commit below is skipped, so disposing the
+					' transaction rolls back any rows already written.
 					replyContext.ErrorContext.AdditionalInformation = "Connection String : " & cnn.Connection.ConnectionString
+					Return replyContext
 				End Try
 				syncTransaction.Commit()
 			End Using
@@ -392,12 +396,12 @@ Public Class ExamSessionGradeProxy
 	End Function
 
 	Public Async Function GetExamSessionGradeModelListByExamBoardGradeAsync(ExamBoardGrade As Guid) As Task(Of ServerModelListReplyContext(Of ExamSessionGradeModel))
-		Dim qsNVC As String = String.Format("ExamBoardGrade={0}		", ExamBoardGrade)
+		Dim qsNVC As String = String.Format("ExamBoardGrade={0}", ExamBoardGrade)
 		Return Await Me.GetModelListAsync(Of ExamSessionGradeModel)("ExamSessionGrade/GetExamSessionGradeModelListByExamBoardGrade", qsNVC).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetExamSessionGradeModelListByExamSessionAsync(ExamSession As Guid) As Task(Of ServerModelListReplyContext(Of ExamSessionGradeModel))
-		Dim qsNVC As String = String.Format("ExamSession={0}		", ExamSession)
+		Dim qsNVC As String = String.Format("ExamSession={0}", ExamSession)
 		Return Await Me.GetModelListAsync(Of ExamSessionGradeModel)("ExamSessionGrade/GetExamSessionGradeModelListByExamSession", qsNVC).ConfigureAwait(False)
 	End Function
 
