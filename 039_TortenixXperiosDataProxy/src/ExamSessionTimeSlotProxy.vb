@@ -111,7 +111,14 @@ Public Class ExamSessionTimeSlotProxy
 
                 For Each sqlCommand In sqlString
 
-                    LocalDatabase.ExecuteLocalSQL(sqlCommand, connManager.Connection)
+                    Dim createCMDReply = LocalDatabase.ExecuteLocalSQL(sqlCommand, connManager.Connection)
+
+                    If (Not createCMDReply.Success) Then
+                        'Failure to create the table will stop execution
+                        replyContext.Success = False
+                        replyContext.ErrorContext = createCMDReply.ErrorContext
+                        Return replyContext
+                    End If
 
                 Next
 
@@ -267,7 +274,7 @@ Public Class ExamSessionTimeSlotProxy
                                 Else
 
                                     sqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", row.LastSyncDateTime)
+                                    sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", row.LastSyncDateTime))
 
                                 End If
 
@@ -301,7 +308,7 @@ Public Class ExamSessionTimeSlotProxy
                                     sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 
                                 Else
-                                    sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", row.LastSyncDateTime))
 
                                 End If
@@ -312,7 +319,7 @@ Public Class ExamSessionTimeSlotProxy
                                 replyContext.Success = False
                                 replyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString())
                                 replyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlInsert)
-                                Exit For
+                                Return replyContext
                             End Try
 
                         End If
@@ -323,6 +330,7 @@ Public Class ExamSessionTimeSlotProxy
                     replyContext.Success = False
                     replyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString())
                     replyContext.ErrorContext.AdditionalInformation = "Connection String : " & connManager.Connection.ConnectionString
+                    Return replyContext
                 End Try
 
                 trnUpdate.Commit()
@@ -687,7 +695,7 @@ Public Class ExamSessionTimeSlotProxy
     ''' <remarks> </remarks>
     Public Async Function GetExamSessionTimeSlotModelListByExamSessionAsync(ExamSession As Guid) As Task(Of ServerModelListReplyContext(Of ExamSessionTimeSlotModel))
 
-        Dim parameters = $"ExamSession={ExamSession}		"
+        Dim parameters = $"ExamSession={ExamSession}"
 
         Return Await Me.GetModelListAsync(Of ExamSessionTimeSlotModel)("ExamSessionTimeSlot/GetExamSessionTimeSlotModelListByExamSession", parameters).ConfigureAwait(False)
 
@@ -701,7 +709,7 @@ Public Class ExamSessionTimeSlotProxy
     ''' <remarks> </remarks>
     Public Async Function GetExamSessionTimeSlotModelListByExamSessionApplicantAsync(ExamSessionApplicant As Guid) As Task(Of ServerModelListReplyContext(Of ExamSessionTimeSlotModel))
 
-        Dim parameters = $"ExamSessionApplicant={ExamSessionApplicant}		"
+        Dim parameters = $"ExamSessionApplicant={ExamSessionApplicant}"
 
         Return Await Me.GetModelListAsync(Of ExamSessionTimeSlotModel)("ExamSessionTimeSlot/GetExamSessionTimeSlotModelListByExamSessionApplicant", parameters).ConfigureAwait(False)
 
