@@ -59,6 +59,11 @@ Public Class FacultyProxy
                 Dim SQL As List(Of String) = FacultyModel.GetCreateSQLite(UseMasterDatabase)
                 For Each s As String In SQL
                     Dim sdrc As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(s, dbConnection.Connection)
+                    If sdrc.Success = False Then
+                        sRC.Success = False
+                        sRC.ErrorContext = sdrc.ErrorContext
+                        Return sRC
+                    End If
                 Next
                 ' False tells the caller the table was recreated, so any rows it held before
                 ' are gone and need a fresh sync.
@@ -161,7 +166,7 @@ Public Class FacultyProxy
                                     cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
                                 End If
 
                                 Await cmdUpdate.ExecuteNonQueryAsync
@@ -182,7 +187,7 @@ Public Class FacultyProxy
                                     cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
                                 End If
                                 Await cmdInsert.ExecuteNonQueryAsync
@@ -190,7 +195,7 @@ Public Class FacultyProxy
                                 sRC.Success = False
                                 sRC.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
                                 sRC.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
-                                Exit For
+                                Return sRC
                             End Try
                         End If
                     Next
@@ -198,6 +203,7 @@ Public Class FacultyProxy
                     sRC.Success = False
                     sRC.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
                     sRC.ErrorContext.AdditionalInformation = "Connection String : " & Connection.Connection.ConnectionString
+                    Return sRC
                 End Try
                 Transaction.Commit()
             End Using
@@ -379,7 +385,7 @@ Public Class FacultyProxy
     End Function
 
     Public Async Function GetFacultyModelListByManagerAsync(ByVal Manager As Guid) As Task(Of ServerModelListReplyContext(Of FacultyModel))
-        Dim sPostText As String = $"Manager={Manager}" & vbTab & vbTab
+        Dim sPostText As String = $"Manager={Manager}"
         Return Await GetModelListAsync(Of FacultyModel)("Faculty/GetFacultyModelListByManager", sPostText).ConfigureAwait(False)
     End Function
 
