@@ -81,6 +81,11 @@ Public Class FundingProxy
                 Dim arrSQL As List(Of String) = FundingModel.GetCreateSQLite(UseMasterDatabase)
                 For Each strSQL As String In arrSQL
                     Dim comSQL As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(strSQL, conn.Connection)
+                    If comSQL.Success = False Then
+                        comReply.Success = False
+                        comReply.ErrorContext = comSQL.ErrorContext
+                        Return comReply
+                    End If
                 Next
                 ' False tells the caller the table was rebuilt rather than reused.
                 comReply.ReplyObject = False
@@ -134,14 +139,17 @@ Public Class FundingProxy
             ' Passing True asks Microsoft.Data.Sqlite for a deferred transaction, which takes the
             ' write lock only at the first write.
             Using tran As SqliteTransaction = conn.Connection.BeginTransaction(True)
+                Dim comCheck As SqliteCommand = Nothing
+                Dim commUpdate As SqliteCommand = Nothing
+                Dim commInsert As SqliteCommand = Nothing
                 Try
 
                     ' The three commands are built once and reused for every model. Their
                     ' parameters are cleared on each pass so that only the current model's values
                     ' are bound.
-                    Dim comCheck As SqliteCommand = New SqliteCommand("Select [Funding] from " & strTableName & " where Funding = @Funding", conn.Connection, tran)
+                    comCheck = New SqliteCommand("Select [Funding] from " & strTableName & " where Funding = @Funding", conn.Connection, tran)
                     comCheck.CommandType = CommandType.Text
-                    Dim commUpdate As SqliteCommand = New SqliteCommand("Update " & strTableName & " " &
+                    commUpdate = New SqliteCommand("Update " & strTableName & " " &
                                                                        "Set [Funding] = @Funding," &
                                                                        "[FundingDsc] = @FundingDsc," &
                                                                        "[Archive] = @Archive," &
@@ -153,7 +161,7 @@ Public Class FundingProxy
 
                     ' New rows always start with RecordDeleted = 0, so a row inserted here is
                     ' never hidden from lookups.
-                    Dim commInsert As SqliteCommand = New SqliteCommand("Insert into " & strTableName & "(" &
+                    commInsert = New SqliteCommand("Insert into " & strTableName & "(" &
                                                                 "[Funding]," &
                                                                 "[FundingDsc]," &
                                                                 "[Archive]," &
@@ -206,7 +214,7 @@ Public Class FundingProxy
                                     commUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     commUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    commUpdate.Parameters.AddWithValue("@LastSyncDateTime", mdl.LastSyncDateTime)
+                                    commUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", mdl.LastSyncDateTime))
                                 End If
                                 Await commUpdate.ExecuteNonQueryAsync
 
@@ -226,7 +234,7 @@ Public Class FundingProxy
                                     commInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     commInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    commInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    commInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     commInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", mdl.LastSyncDateTime))
                                 End If
                                 Await commInsert.ExecuteNonQueryAsync
@@ -235,7 +243,7 @@ Public Class FundingProxy
                                 comReply.Success = False
                                 comReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 comReply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(commInsert)
-                                Exit For
+                                Return comReply
                             End Try
                         End If
                     Next
@@ -243,6 +251,11 @@ Public Class FundingProxy
                     comReply.Success = False
                     comReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     comReply.ErrorContext.AdditionalInformation = "Connection String : " & conn.Connection.ConnectionString
+                    Return comReply
+                Finally
+                    comCheck?.Dispose()
+                    commUpdate?.Dispose()
+                    commInsert?.Dispose()
                 End Try
                 tran.Commit()
             End Using
