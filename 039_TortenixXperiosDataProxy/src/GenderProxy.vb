@@ -92,7 +92,13 @@ Public Class GenderProxy
 
                 For Each CreateSQL As String In SQL
 
-                    LocalDatabase.ExecuteLocalSQL(CreateSQL, DD.Connection)
+                    Dim rcCreate As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(CreateSQL, DD.Connection)
+
+                    If Not rcCreate.Success Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = rcCreate.ErrorContext
+                        Return ReplyContext
+                    End If
 
                 Next
 
@@ -242,7 +248,7 @@ Public Class GenderProxy
                                     cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else 'This record is being modified outside of the sync process if the update is a success so do not alter the LastSyncDateTime so the record is picked up at next sync
                                     cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
 
                                 ' An update that matches no row raises no error here.
@@ -273,7 +279,7 @@ Public Class GenderProxy
                                     cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
 
@@ -283,10 +289,9 @@ Public Class GenderProxy
                                 ReplyContext.Success = False
                                 ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 ReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
-                                ' An insert failure leaves the loop instead of returning, so
-                                ' control falls through to Commit and rows written before it
-                                ' are kept.
-                                Exit For
+                                ' An insert failure returns without Commit, like the update
+                                ' failure, so rows written before it are rolled back.
+                                Return ReplyContext
                             End Try
 
                         End If
@@ -297,10 +302,9 @@ Public Class GenderProxy
                     ReplyContext.Success = False
                     ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & DD.Connection.ConnectionString
+                    Return ReplyContext
                 End Try
 
-                ' Commit runs even when the outer Catch has set Success to False, so the
-                ' caller must read Success rather than assume nothing was written.
                 tsqlCheck.Commit()
 
             End Using
