@@ -95,7 +95,14 @@ Public Class GroupEquipmentOrderProxy
                 Dim SQLList As List(Of String) = Models.GroupEquipmentOrderModel.GetCreateSQLite(Me.UseMasterDatabase)
 
                 For Each SQL As String In SQLList
-                    LocalDatabase.ExecuteLocalSQL(SQL, DBConnection.Connection)
+                    rs = LocalDatabase.ExecuteLocalSQL(SQL, DBConnection.Connection)
+
+                    If Not rs.Success Then
+                        ReturnVal.Success = False
+                        ReturnVal.ErrorContext = rs.ErrorContext
+                        rc = ReturnVal
+                        Return rc
+                    End If
                 Next
 
                 ReturnVal.ReplyObject = False 'as the table sync no has changed due to the change in structure
@@ -253,7 +260,7 @@ Public Class GroupEquipmentOrderProxy
                             Else
                                 'Update ModifiedDateTime, but not LastSyncDateTime
                                 scmdUpdateObject.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                scmdUpdateObject.Parameters.AddWithValue("@LastSyncDateTime", cls.LastSyncDateTime)
+                                scmdUpdateObject.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", cls.LastSyncDateTime))
                             End If
 
                             Await scmdUpdateObject.ExecuteNonQueryAsync()
@@ -276,7 +283,7 @@ Public Class GroupEquipmentOrderProxy
                                 scmdInsertObject.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                             Else
                                 'Update ModifiedDateTime, but not LastSyncDateTime
-                                scmdInsertObject.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                scmdInsertObject.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 scmdInsertObject.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", cls.LastSyncDateTime))
                             End If
 
@@ -287,6 +294,8 @@ Public Class GroupEquipmentOrderProxy
                     ReturnValue.Success = False
                     ReturnValue.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     ReturnValue.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(scmdUpdateObject)
+                    ' Returning here disposes the transaction without a commit, so the batch is rolled back.
+                    Return ReturnValue
                 End Try
 
                 tran.Commit()
@@ -558,7 +567,7 @@ Public Class GroupEquipmentOrderProxy
 
     Async Function GetGroupEquipmentOrderModelListByInvoiceTransIDAsync(InvoiceTransID As Guid) As Task(Of ServerModelListReplyContext(Of GroupEquipmentOrderModel))
         Dim rt As ServerModelListReplyContext(Of GroupEquipmentOrderModel)
-        Dim rv As String = String.Format("InvoiceTransID={0}" & vbTab & vbTab, InvoiceTransID)
+        Dim rv As String = String.Format("InvoiceTransID={0}", InvoiceTransID)
 
         rt = Await GetModelListAsync(Of GroupEquipmentOrderModel)("GroupEquipmentOrder/GetGroupEquipmentOrderModelListByInvoiceTransID", rv).ConfigureAwait(False)
 
@@ -567,7 +576,7 @@ Public Class GroupEquipmentOrderProxy
 
     Async Function GetGroupEquipmentOrderModelListByGroupEquipmentAsync(GroupEquipment As Guid) As Task(Of ServerModelListReplyContext(Of GroupEquipmentOrderModel))
         Dim rt As ServerModelListReplyContext(Of GroupEquipmentOrderModel)
-        Dim rv As String = String.Format("GroupEquipment={0}" & vbTab & vbTab, GroupEquipment)
+        Dim rv As String = String.Format("GroupEquipment={0}", GroupEquipment)
 
         rt = Await GetModelListAsync(Of GroupEquipmentOrderModel)("GroupEquipmentOrder/GetGroupEquipmentOrderModelListByGroupEquipment", rv).ConfigureAwait(False)
 
@@ -576,7 +585,7 @@ Public Class GroupEquipmentOrderProxy
 
     Async Function GetGroupEquipmentOrderModelListByGroupMemberIDAsync(GroupMemberID As Guid) As Task(Of ServerModelListReplyContext(Of GroupEquipmentOrderModel))
         Dim rt As ServerModelListReplyContext(Of GroupEquipmentOrderModel)
-        Dim rv As String = String.Format("GroupMemberID={0}" & vbTab & vbTab, GroupMemberID)
+        Dim rv As String = String.Format("GroupMemberID={0}", GroupMemberID)
 
         rt = Await GetModelListAsync(Of GroupEquipmentOrderModel)("GroupEquipmentOrder/GetGroupEquipmentOrderModelListByGroupMemberID", rv).ConfigureAwait(False)
 
@@ -585,7 +594,7 @@ Public Class GroupEquipmentOrderProxy
 
     Async Function GetGroupEquipmentOrderModelListByVATCodeAsync(VATCode As Guid) As Task(Of ServerModelListReplyContext(Of GroupEquipmentOrderModel))
         Dim rt As ServerModelListReplyContext(Of GroupEquipmentOrderModel)
-        Dim rv As String = String.Format("VATCode={0}" & vbTab & vbTab, VATCode)
+        Dim rv As String = String.Format("VATCode={0}", VATCode)
 
         rt = Await GetModelListAsync(Of GroupEquipmentOrderModel)("GroupEquipmentOrder/GetGroupEquipmentOrderModelListByVATCode", rv).ConfigureAwait(False)
 
