@@ -70,7 +70,12 @@ Public Class GroupEquipmentProxy
 
                 Dim createSQLStatements As List(Of String) = GroupEquipmentModel.GetCreateSQLite(UseMasterDatabase)
                 For Each createSQL In createSQLStatements
-                    LocalDatabase.ExecuteLocalSQL(createSQL, DBConn.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(createSQL, DBConn.Connection)
+                    If Not createReply.Success Then
+                        Result.Success = False
+                        Result.ErrorContext = createReply.ErrorContext
+                        Return Result
+                    End If
                 Next
                 ' False tells the caller the table was just created or rebuilt and is empty.
                 ' True means it already existed at the current version.
@@ -122,13 +127,13 @@ Public Class GroupEquipmentProxy
             Using dbTransaction = DBConn.Connection.BeginTransaction(True)
                 ' Reads only the key column, because the query exists only to test whether the
                 ' row is present.
-                Dim selectCMD As New SqliteCommand("Select " & "[GroupEquipment]" & " from " & TableName & " where GroupEquipment = @GroupEquipment", DBConn.Connection, dbTransaction)
+                Using selectCMD As New SqliteCommand("Select " & "[GroupEquipment]" & " from " & TableName & " where GroupEquipment = @GroupEquipment", DBConn.Connection, dbTransaction)
                 selectCMD.CommandType = System.Data.CommandType.Text
-                Dim updateCMD As New SqliteCommand("Update " & TableName & " Set " & "[GroupEquipment] = @GroupEquipment" & "," & "[GroupEquipmentDsc] = @GroupEquipmentDsc" & "," & "[GroupID] = @GroupID" & "," & "[SizeRequired] = @SizeRequired" & "," & "[SizeExample] = @SizeExample" & "," & "[Mandatory] = @Mandatory" & "," & "[Cost] = @Cost" & "," & "[ModifiedDateTime] = @ModifiedDateTime, [LastSyncDateTime] = @LastSyncDateTime Where  " & "[GroupEquipment]" & "= @GroupEquipment", DBConn.Connection, dbTransaction)
+                Using updateCMD As New SqliteCommand("Update " & TableName & " Set " & "[GroupEquipment] = @GroupEquipment" & "," & "[GroupEquipmentDsc] = @GroupEquipmentDsc" & "," & "[GroupID] = @GroupID" & "," & "[SizeRequired] = @SizeRequired" & "," & "[SizeExample] = @SizeExample" & "," & "[Mandatory] = @Mandatory" & "," & "[Cost] = @Cost" & "," & "[ModifiedDateTime] = @ModifiedDateTime, [LastSyncDateTime] = @LastSyncDateTime Where  " & "[GroupEquipment]" & "= @GroupEquipment", DBConn.Connection, dbTransaction)
                 updateCMD.CommandType = System.Data.CommandType.Text
                 ' New rows always start with RecordDeleted = 0 so they appear in lookups at
                 ' once.
-                Dim insertCMD As New SqliteCommand("Insert into " & TableName & "(" & "[GroupEquipment]" & "," & "[GroupEquipmentDsc]" & "," & "[GroupID]" & "," & "[SizeRequired]" & "," & "[SizeExample]" & "," & "[Mandatory]" & "," & "[Cost]" & "," & "[ModifiedDateTime]" & "," & "[LastSyncDateTime]" & "," & "[RecordDeleted]" & ") values " & "(@GroupEquipment,@GroupEquipmentDsc,@GroupID,@SizeRequired,@SizeExample,@Mandatory,@Cost,@ModifiedDateTime,@LastSyncDateTime" & ",0" & ")", DBConn.Connection, dbTransaction)
+                Using insertCMD As New SqliteCommand("Insert into " & TableName & "(" & "[GroupEquipment]" & "," & "[GroupEquipmentDsc]" & "," & "[GroupID]" & "," & "[SizeRequired]" & "," & "[SizeExample]" & "," & "[Mandatory]" & "," & "[Cost]" & "," & "[ModifiedDateTime]" & "," & "[LastSyncDateTime]" & "," & "[RecordDeleted]" & ") values " & "(@GroupEquipment,@GroupEquipmentDsc,@GroupID,@SizeRequired,@SizeExample,@Mandatory,@Cost,@ModifiedDateTime,@LastSyncDateTime" & ",0" & ")", DBConn.Connection, dbTransaction)
                 insertCMD.CommandType = System.Data.CommandType.Text
 
                 Try
@@ -177,7 +182,7 @@ Public Class GroupEquipmentProxy
                                     updateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     updateCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    updateCMD.Parameters.AddWithValue("@LastSyncDateTime", GroupEquipmentModel.LastSyncDateTime)
+                                    updateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", GroupEquipmentModel.LastSyncDateTime))
                                 End If
 
                                 Await updateCMD.ExecuteNonQueryAsync()
@@ -201,7 +206,7 @@ Public Class GroupEquipmentProxy
                                     insertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    insertCMD.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    insertCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     insertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", GroupEquipmentModel.LastSyncDateTime))
                                 End If
 
@@ -210,10 +215,9 @@ Public Class GroupEquipmentProxy
                                 Result.Success = False
                                 Result.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString())
                                 Result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCMD)
-                                ' Unlike the select and update failures, this leaves the loop
-                                ' instead of returning, so execution still reaches the Commit
-                                ' below.
-                                Exit For
+                                ' Like the select and update failures, this returns at once,
+                                ' so the Commit below is not reached.
+                                Return Result
                             End Try
                         End If
                     Next
@@ -221,12 +225,14 @@ Public Class GroupEquipmentProxy
                     Result.Success = False
                     Result.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString())
                     Result.ErrorContext.AdditionalInformation = "Connection String : " & DBConn.Connection.ConnectionString
+                    Return Result
                 End Try
-                ' Commit runs whether or not the loop failed. After an insert failure (Exit
-                ' For), the rows written before it are kept. A select or update failure
-                ' returns earlier, so the transaction is disposed uncommitted and the whole
-                ' batch is rolled back.
+                ' Every failure returns earlier, so the transaction is disposed uncommitted
+                ' and the whole batch is rolled back.
                 dbTransaction.Commit()
+                End Using
+                End Using
+                End Using
             End Using
         End Using
         Return Result
@@ -394,7 +400,7 @@ Public Class GroupEquipmentProxy
     End Function
 
     Public Async Function GetGroupEquipmentModelListByGroupIDAsync(GroupID As Guid) As Task(Of ServerModelListReplyContext(Of GroupEquipmentModel))
-        Dim FilterString As String = $"GroupID={GroupID}			"
+        Dim FilterString As String = $"GroupID={GroupID}"
         Return Await GetModelListAsync(Of GroupEquipmentModel)("GroupEquipment/GetGroupEquipmentModelListByGroupID", FilterString).ConfigureAwait(False)
     End Function
 
