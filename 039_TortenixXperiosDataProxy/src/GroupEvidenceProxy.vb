@@ -72,7 +72,12 @@ Public Class GroupEvidenceProxy
                 End If
                 CreateSQL = GroupEvidenceModel.GetCreateSQLite(UseMasterDatabase)
                 For Each Cmd As String In CreateSQL
-                    LocalDatabase.ExecuteLocalSQL(Cmd, DbConnection.Connection)
+                    Dim crReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(Cmd, DbConnection.Connection)
+                    If Not crReply.Success Then
+                        Reply.Success = False
+                        Reply.ErrorContext = crReply.ErrorContext
+                        Return Reply
+                    End If
                 Next
                 Reply.ReplyObject = False ' Table was Recreated
             End If
@@ -197,7 +202,7 @@ Public Class GroupEvidenceProxy
                                 Else
                                     'Set Pending Change
                                     UpdateRecordCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    UpdateRecordCmd.Parameters.AddWithValue("@LastSyncDateTime", GroupEvidenceModel.LastSyncDateTime)
+                                    UpdateRecordCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", GroupEvidenceModel.LastSyncDateTime))
                                 End If
 
                                 Await UpdateRecordCmd.ExecuteNonQueryAsync
@@ -226,7 +231,7 @@ Public Class GroupEvidenceProxy
                                     InsertRecordCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     'Set Pending Change
-                                    InsertRecordCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    InsertRecordCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     InsertRecordCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", GroupEvidenceModel.LastSyncDateTime))
                                 End If
 
@@ -235,7 +240,7 @@ Public Class GroupEvidenceProxy
                                 Reply.Success = False
                                 Reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 Reply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(InsertRecordCmd)
-                                Exit For
+                                Return Reply
                             End Try
 
                         End If
@@ -244,10 +249,14 @@ Public Class GroupEvidenceProxy
                     Reply.Success = False
                     Reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     Reply.ErrorContext.AdditionalInformation = "Connection String : " & DbConnection.Connection.ConnectionString
+                    Return Reply
+                Finally
+                    CheckRecordCmd?.Dispose()
+                    UpdateRecordCmd?.Dispose()
+                    InsertRecordCmd?.Dispose()
                 End Try
-                ' This commit also runs after an insert error has ended the loop. The early
-                ' returns above leave the Using block without committing, so disposing the
-                ' transaction rolls back every row written in this call.
+                ' The early returns above leave the Using block without committing, so disposing
+                ' the transaction rolls back every row written in this call.
                 tn.Commit()
             End Using
 
@@ -454,7 +463,7 @@ Public Class GroupEvidenceProxy
 
 
     Public Async Function GetGroupEvidenceModelListByGroupMemberIDAsync(GroupMemberID As Guid) As Task(Of ServerModelListReplyContext(Of GroupEvidenceModel))
-        Dim QueryString As String = String.Format("GroupMemberID={0}" & vbTab & vbTab, GroupMemberID)
+        Dim QueryString As String = String.Format("GroupMemberID={0}", GroupMemberID)
         Return Await GetModelListAsync(Of GroupEvidenceModel)("GroupEvidence/GetGroupEvidenceModelListByGroupMemberID", QueryString).ConfigureAwait(False)
     End Function
 
