@@ -45,7 +45,7 @@ Partial Public Class GroupMemberProxy
                 ' The three commands are built once and reused for every record, with only
                 ' their parameters changing per record. This Catch handles anything thrown
                 ' outside the inner handlers, such as a failure while binding the select
-                ' parameter. After it runs, execution still reaches Commit.
+                ' parameter, and returns before Commit.
                 Try
                     ' An empty list skips the loop entirely, and an empty transaction is
                     ' committed.
@@ -158,7 +158,7 @@ Partial Public Class GroupMemberProxy
                                     UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", GroupMember.LastSyncDateTime)
+                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", GroupMember.LastSyncDateTime))
                                 End If
                                 ' The model is matched only by GroupMemberID, and the row is
                                 ' overwritten column for column with the model's values.
@@ -240,18 +240,17 @@ Partial Public Class GroupMemberProxy
                                     InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", GroupMember.LastSyncDateTime))
                                 End If
                                 Await InsertCommand.ExecuteNonQueryAsync()
                             Catch ex As Exception
-                                ' An insert failure only leaves the loop. Execution then
-                                ' reaches Commit, so rows written for earlier records in the
-                                ' batch are kept and the remaining records are not attempted.
+                                ' An insert failure also returns before Commit, so the whole
+                                ' batch is rolled back when the transaction is disposed.
                                 Reply.Success = False
                                 Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod().ToString)
                                 Reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCommand)
-                                Exit For
+                                Return Reply
                             End Try
                         End If
                     Next
@@ -262,9 +261,9 @@ Partial Public Class GroupMemberProxy
                     ' instead of a command dump, because no single command is known to have
                     ' failed.
                     Reply.ErrorContext.AdditionalInformation = "Connection String : " & DB.Connection.ConnectionString
+                    Return Reply
                 End Try
-                ' Commit runs on every path that reaches this line, including after the outer
-                ' Catch and after an insert failure. Only the Return paths above skip it.
+                ' Commit runs only when no failure occurred. The Return paths above skip it.
                 Transaction.Commit()
             End Using
         End Using
