@@ -84,7 +84,7 @@ Partial Public Class GroupProxy
     Public Async Function UpdateGroupToSyncAsync(RecordInSync As Boolean, GroupModel As GroupModel) As Task(Of ServerReplyContext)
         ' A single model is wrapped in a one-element list so it goes through the same path as
         ' a batch.
-        Return Await UpdateGroupListToSyncAsync(RecordInSync, New List(Of GroupModel) From {GroupModel})
+        Return Await UpdateGroupListToSyncAsync(RecordInSync, New List(Of GroupModel) From {GroupModel}).ConfigureAwait(False)
     End Function
 
 #End Region
