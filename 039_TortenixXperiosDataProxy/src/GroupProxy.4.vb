@@ -120,7 +120,7 @@ Partial Public Class GroupProxy
                                     sqlite_comm_update.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     sqlite_comm_update.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    sqlite_comm_update.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                                    sqlite_comm_update.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
                                 Await sqlite_comm_update.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -172,7 +172,7 @@ Partial Public Class GroupProxy
                                     sqlite_comm_insert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     sqlite_comm_insert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    sqlite_comm_insert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    sqlite_comm_insert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     sqlite_comm_insert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
                                 Await sqlite_comm_insert.ExecuteNonQueryAsync
@@ -180,10 +180,9 @@ Partial Public Class GroupProxy
                                 result.Success = False
                                 result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlite_comm_insert)
-                                ' Exit For stops the loop but still reaches the commit below, so
-                                ' rows written before this model are kept. This differs from the
-                                ' returns used for check and update failures.
-                                Exit For
+                                ' As with the check and update failures, this return skips the
+                                ' commit and rolls back the whole batch.
+                                Return result
                             End Try
                         End If
                     Next
@@ -194,9 +193,10 @@ Partial Public Class GroupProxy
                     result.Success = False
                     result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     result.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
+                    Return result
                 End Try
-                ' This runs after the loop ends, after Exit For and after the outer catch, so
-                ' writes made before an error caught in those paths are committed.
+                ' This runs only after the loop ends without an error. Every failure path returns
+                ' before it, so the transaction is rolled back and no partial batch is committed.
                 xn.Commit()
             End Using
         End Using
