@@ -74,7 +74,13 @@ Partial Public Class GroupProxy
 				Dim createSQL = Models.GroupModel.GetCreateSQLite(UseMasterDatabase)
 
 				For Each strSQL In createSQL
-					LocalDatabase.ExecuteLocalSQL(strSQL, conLocal.Connection)
+					Dim createReply = LocalDatabase.ExecuteLocalSQL(strSQL, conLocal.Connection)
+					If Not createReply.Success Then
+						value.Success = False
+						value.ErrorContext = createReply.ErrorContext
+						value.ReplyObject = False
+						Return value
+					End If
 				Next
 
 				' False tells the caller the table was just created and holds no rows, so it must
@@ -190,19 +196,19 @@ Partial Public Class GroupProxy
 
 	Public Async Function GetGroupModelListByActivitySectionAsync(ActivitySection As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
 		' Interpolated Guids use the hyphenated hexadecimal form, which needs no URL escaping.
-		Dim getArguments As String = $"ActivitySection={ActivitySection}&GroupDependantsMask={GroupDependantsMask}		"
+		Dim getArguments As String = $"ActivitySection={ActivitySection}&GroupDependantsMask={GroupDependantsMask}"
 		Dim value = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByActivitySection", getArguments).ConfigureAwait(False)
 		Return value
 	End Function
 
 	Public Async Function GetGroupModelListByCentreIDAsync(CentreID As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
-		Dim getArguments As String = $"CentreID={CentreID}&GroupDependantsMask={GroupDependantsMask}		"
+		Dim getArguments As String = $"CentreID={CentreID}&GroupDependantsMask={GroupDependantsMask}"
 		Dim value = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByCentreID", getArguments).ConfigureAwait(False)
 		Return value
 	End Function
 
 	Public Async Function GetGroupModelListByDepartmentAsync(Department As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
-		Dim getArguments As String = $"Department={Department}&GroupDependantsMask={GroupDependantsMask}		"
+		Dim getArguments As String = $"Department={Department}&GroupDependantsMask={GroupDependantsMask}"
 		Dim value = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByDepartment", getArguments).ConfigureAwait(False)
 		Return value
 	End Function
