@@ -58,7 +58,12 @@ Public Class HireAssignmentProxy
                 End If
                 Dim statements As List(Of String) = HireAssignmentModel.GetCreateSQLite(UseMasterDatabase)
                 For Each stmt As String In statements
-                    LocalDatabase.ExecuteLocalSQL(stmt, dbc.Connection)
+                    Dim resCreate = LocalDatabase.ExecuteLocalSQL(stmt, dbc.Connection)
+                    If resCreate.Success = False Then
+                        err.Success = False
+                        err.ErrorContext = resCreate.ErrorContext
+                        Return err
+                    End If
                 Next
                 ' False tells the caller the table was just created and is empty; True means an
                 ' existing table at the current version was kept.
@@ -211,7 +216,7 @@ Public Class HireAssignmentProxy
                                     procUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     procUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    procUpdate.Parameters.AddWithValue("@LastSyncDateTime", [mod].LastSyncDateTime)
+                                    procUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{[mod].LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await procUpdate.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -235,7 +240,7 @@ Public Class HireAssignmentProxy
                                     procInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     procInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    procInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    procInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     procInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{[mod].LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await procInsert.ExecuteNonQueryAsync
@@ -243,9 +248,7 @@ Public Class HireAssignmentProxy
                                 res.Success = False
                                 res.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 res.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(procInsert)
-                                ' Exit For still reaches Commit below. Rows written before the
-                                ' failing insert are kept, and res carries the failure.
-                                Exit For
+                                Return res
                             End Try
 
                         End If
@@ -253,10 +256,11 @@ Public Class HireAssignmentProxy
 
                 Catch ex As Exception
                     ' Catches failures outside the per-command blocks; the connection string is
-                    ' recorded instead of a command. Commit still runs after this.
+                    ' recorded instead of a command.
                     res.Success = False
                     res.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     res.ErrorContext.AdditionalInformation = "Connection String : " & dbc.Connection.ConnectionString
+                    Return res
                 End Try
                 Call txn.Commit()
             End Using
@@ -456,12 +460,12 @@ Public Class HireAssignmentProxy
 #Region "GetUpdatedByLinkType"
 
     Public Async Function GetHireAssignmentModelListByHireIDAsync(ByVal HireID As Guid) As Task(Of ServerModelListReplyContext(Of HireAssignmentModel))
-    Dim strParameters = $"HireID={HireID.ToString}{vbTab}{vbTab}"
+    Dim strParameters = $"HireID={HireID.ToString}"
     Return Await GetModelListAsync(Of HireAssignmentModel)("HireAssignment/GetHireAssignmentModelListByHireID", strParameters).ConfigureAwait(False)
   End Function
 
     Public Async Function GetHireAssignmentModelListByResourceIDAsync(ByVal ResourceID As Guid) As Task(Of ServerModelListReplyContext(Of HireAssignmentModel))
-    Dim strParameters = $"ResourceID={ResourceID.ToString}{vbTab}{vbTab}"
+    Dim strParameters = $"ResourceID={ResourceID.ToString}"
     Return Await GetModelListAsync(Of HireAssignmentModel)("HireAssignment/GetHireAssignmentModelListByResourceID", strParameters).ConfigureAwait(False)
   End Function
 
