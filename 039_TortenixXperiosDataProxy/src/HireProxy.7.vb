@@ -161,7 +161,7 @@ Partial Public Class HireProxy
                                     sqliteUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     sqliteUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    sqliteUpdate.Parameters.AddWithValue("@LastSyncDateTime", HireModel.LastSyncDateTime)
+                                    sqliteUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", HireModel.LastSyncDateTime))
                                 End If
 
                                 ' The affected-row count is not read. The existence check above,
@@ -243,7 +243,7 @@ Partial Public Class HireProxy
                                     sqliteInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     sqliteInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    sqliteInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    sqliteInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     sqliteInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", HireModel.LastSyncDateTime))
                                 End If
 
@@ -254,7 +254,7 @@ Partial Public Class HireProxy
                                 serverReply.Success = False
                                 serverReply.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod().ToString)
                                 serverReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqliteInsert)
-                                Exit For
+                                Return serverReply
                             End Try
                         End If
                     Next
@@ -266,6 +266,7 @@ Partial Public Class HireProxy
                     serverReply.Success = False
                     serverReply.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod().ToString)
                     serverReply.ErrorContext.AdditionalInformation = "Connection String : " & haveconnection.Connection.ConnectionString
+                    Return serverReply
                 End Try
                 transaction.Commit()
             End Using
