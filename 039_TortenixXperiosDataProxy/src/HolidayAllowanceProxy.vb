@@ -65,6 +65,11 @@ Public Class HolidayAllowanceProxy
                 Dim sl As List(Of String) = HolidayAllowanceModel.GetCreateSQLite(UseMasterDatabase)
                 For Each s As String In sl
                     sra = LocalDatabase.ExecuteLocalSQL(s, lcl.Connection)
+                    If Not sra.Success Then
+                        sri.Success = False
+                        sri.ErrorContext = sra.ErrorContext
+                        Return sri
+                    End If
                 Next
                 ' False tells the caller the table was just created or rebuilt, so any rows it
                 ' held before are gone. True means the existing table already matched the
@@ -158,7 +163,7 @@ Public Class HolidayAllowanceProxy
                                                 sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             Else
                                                 sqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                                sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", item.LastSyncDateTime)
+                                                sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", item.LastSyncDateTime))
                                             End If
                                             Await sqlUpdate.ExecuteNonQueryAsync
                                         Catch ex As Exception
@@ -178,10 +183,7 @@ Public Class HolidayAllowanceProxy
                                                 sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             Else
-                                                ' Unlike the update branch, ModifiedDateTime is
-                                                ' passed as a DateTime value rather than
-                                                ' preformatted text.
-                                                sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                                sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                                 sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", item.LastSyncDateTime))
                                             End If
                                             Await sqlInsert.ExecuteNonQueryAsync()
@@ -189,7 +191,7 @@ Public Class HolidayAllowanceProxy
                                             sRet.Success = False
                                             sRet.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             sRet.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(sqlInsert)
-                                            Exit For
+                                            Return sRet
                                         End Try
                                     End If
                                 Next
@@ -197,11 +199,10 @@ Public Class HolidayAllowanceProxy
                                 sRet.Success = False
                                 sRet.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 sRet.ErrorContext.AdditionalInformation = "Connection String : " & lcl.Connection.ConnectionString
+                                Return sRet
                             End Try
-                            ' Commit runs on every path that reaches this line, including
-                            ' after Exit For and after the outer Catch. Rows written before
-                            ' the failing insert are therefore kept, and the failure is
-                            ' reported only through sRet.
+                            ' Every failure returns before this line, so its earlier rows roll
+                            ' back, and the failure is reported through sRet.
                             lclTrans.Commit()
                         End Using
                     End Using
@@ -388,7 +389,7 @@ Public Class HolidayAllowanceProxy
     End Function
 
     Public Async Function GetHolidayAllowanceModelListByContactIDAsync(ContactID As Guid) As Task(Of ServerModelListReplyContext(Of HolidayAllowanceModel))
-        Dim stParams As String = String.Format("ContactID={0}" & vbTab & vbTab, ContactID)
+        Dim stParams As String = String.Format("ContactID={0}", ContactID)
         Return Await GetModelListAsync(Of HolidayAllowanceModel)("HolidayAllowance/GetHolidayAllowanceModelListByContactID", stParams).ConfigureAwait(False)
     End Function
 
