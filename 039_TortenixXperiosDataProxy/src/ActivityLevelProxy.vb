@@ -72,7 +72,12 @@ Public Sub New()
                 Dim CmdStr As List(Of String) = ActivityLevelModel.GetCreateSQLite(UseMasterDatabase)
 
                 For Each Cmd In CmdStr
-                    LocalDatabase.ExecuteLocalSQL(Cmd, LocalDB.Connection)
+                    Dim CreateRC As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(Cmd, LocalDB.Connection)
+                    If CreateRC.Success = False Then
+                        rc.Success = False
+                        rc.ErrorContext = CreateRC.ErrorContext
+                        Return rc
+                    End If
                 Next
                 ' ReplyObject False tells the caller the table was rebuilt in this call. True
                 ' means it was already current.
@@ -175,7 +180,7 @@ Public Sub New()
                                     UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", mod0.LastSyncDateTime)
+                                    UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", mod0.LastSyncDateTime))
                                 End If
 
                                 Await UpdateCmd.ExecuteNonQueryAsync()
@@ -196,7 +201,7 @@ Public Sub New()
                                     InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", mod0.LastSyncDateTime))
                                 End If
                                 Await InsertCmd.ExecuteNonQueryAsync()
@@ -206,7 +211,7 @@ Public Sub New()
                                 rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod().ToString)
                                 rc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCmd)
 
-                                Exit For
+                                Return rc
 
                             End Try
 
@@ -219,7 +224,7 @@ Public Sub New()
 
                     rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod().ToString)
                     rc.ErrorContext.AdditionalInformation = "Connection String : " & LocalDB.Connection.ConnectionString
-
+                    Return rc
                 End Try
                 tr.Commit()
             End Using
