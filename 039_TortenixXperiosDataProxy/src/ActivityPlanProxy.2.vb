@@ -13,10 +13,8 @@ Partial Public Class ActivityPlanProxy
         Dim ReplyContext As ServerModelListReplyContext(Of ActivityPlanModel)
 
         ' The Guid prints in its default hyphenated form and the mask as plain decimal, so neither
-        ' needs escaping; a mask of 5 ends the string with "ActivityPlanDependantsMask=5" and then
-        ' the two tabs. Every overload in this class ends its context with the same two tab
-        ' characters, so keep them when adding one.
-        Context = String.Format("Activity={0}&ActivityPlanDependantsMask={1}" & vbTab & vbTab, Activity, ActivityPlanDependantsMask)
+        ' needs escaping; a mask of 5 ends the string with "ActivityPlanDependantsMask=5".
+        Context = String.Format("Activity={0}&ActivityPlanDependantsMask={1}", Activity, ActivityPlanDependantsMask)
         ' ConfigureAwait(False) lets the rest of the method run without the caller's
         ' synchronization context, so a caller that blocks on this task from a UI thread does not
         ' deadlock here.
@@ -29,7 +27,7 @@ Partial Public Class ActivityPlanProxy
         Dim Context As String
         Dim ReplyContext As ServerModelListReplyContext(Of ActivityPlanModel)
 
-        Context = String.Format("Audition={0}&ActivityPlanDependantsMask={1}" & vbTab & vbTab, Audition, ActivityPlanDependantsMask)
+        Context = String.Format("Audition={0}&ActivityPlanDependantsMask={1}", Audition, ActivityPlanDependantsMask)
         ReplyContext = Await Me.GetModelListAsync(Of ActivityPlanModel)("ActivityPlan/GetActivityPlanModelListByAudition", Context).ConfigureAwait(False)
 
         Return ReplyContext
@@ -39,7 +37,7 @@ Partial Public Class ActivityPlanProxy
         Dim Context As String
         Dim ReplyContext As ServerModelListReplyContext(Of ActivityPlanModel)
 
-        Context = String.Format("VenueID={0}&ActivityPlanDependantsMask={1}" & vbTab & vbTab, VenueID, ActivityPlanDependantsMask)
+        Context = String.Format("VenueID={0}&ActivityPlanDependantsMask={1}", VenueID, ActivityPlanDependantsMask)
         ReplyContext = Await Me.GetModelListAsync(Of ActivityPlanModel)("ActivityPlan/GetActivityPlanModelListByVenueID", Context).ConfigureAwait(False)
 
         Return ReplyContext
@@ -49,7 +47,7 @@ Partial Public Class ActivityPlanProxy
         Dim Context As String
         Dim ReplyContext As ServerModelListReplyContext(Of ActivityPlanModel)
 
-        Context = String.Format("Debtor={0}&ActivityPlanDependantsMask={1}" & vbTab & vbTab, Debtor, ActivityPlanDependantsMask)
+        Context = String.Format("Debtor={0}&ActivityPlanDependantsMask={1}", Debtor, ActivityPlanDependantsMask)
         ReplyContext = Await Me.GetModelListAsync(Of ActivityPlanModel)("ActivityPlan/GetActivityPlanModelListByDebtor", Context).ConfigureAwait(False)
 
         Return ReplyContext
@@ -59,7 +57,7 @@ Partial Public Class ActivityPlanProxy
         Dim Context As String
         Dim ReplyContext As ServerModelListReplyContext(Of ActivityPlanModel)
 
-        Context = String.Format("EventID={0}&ActivityPlanDependantsMask={1}" & vbTab & vbTab, EventID, ActivityPlanDependantsMask)
+        Context = String.Format("EventID={0}&ActivityPlanDependantsMask={1}", EventID, ActivityPlanDependantsMask)
         ReplyContext = Await Me.GetModelListAsync(Of ActivityPlanModel)("ActivityPlan/GetActivityPlanModelListByEventID", Context).ConfigureAwait(False)
 
         Return ReplyContext
@@ -69,7 +67,7 @@ Partial Public Class ActivityPlanProxy
         Dim Context As String
         Dim ReplyContext As ServerModelListReplyContext(Of ActivityPlanModel)
 
-        Context = String.Format("ExamSession={0}&ActivityPlanDependantsMask={1}" & vbTab & vbTab, ExamSession, ActivityPlanDependantsMask)
+        Context = String.Format("ExamSession={0}&ActivityPlanDependantsMask={1}", ExamSession, ActivityPlanDependantsMask)
         ReplyContext = Await Me.GetModelListAsync(Of ActivityPlanModel)("ActivityPlan/GetActivityPlanModelListByExamSession", Context).ConfigureAwait(False)
 
         Return ReplyContext
