@@ -24,17 +24,17 @@ Partial Public Class ActivityPlanProxy
     ''' digits. The mask is forwarded as a plain integer and never checked here.
     ''' </summary>
     Public Async Function GetActivityPlanModelListByGroupIDAsync(GroupID As Guid, ActivityPlanDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of Tortenix.Xperios.Models.ActivityPlanModel))
-        Dim Uri As String = $"GroupID={GroupID}&ActivityPlanDependantsMask={ActivityPlanDependantsMask}		"
+        Dim Uri As String = $"GroupID={GroupID}&ActivityPlanDependantsMask={ActivityPlanDependantsMask}"
         Return Await Me.GetModelListAsync(Of Tortenix.Xperios.Models.ActivityPlanModel)("ActivityPlan/GetActivityPlanModelListByGroupID", Uri).ConfigureAwait(False)
     End Function
 
     Public Async Function GetActivityPlanModelListByLedgerCodeAsync(LedgerCode As Guid, ActivityPlanDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of Tortenix.Xperios.Models.ActivityPlanModel))
-        Dim Uri As String = $"LedgerCode={LedgerCode}&ActivityPlanDependantsMask={ActivityPlanDependantsMask}		"
+        Dim Uri As String = $"LedgerCode={LedgerCode}&ActivityPlanDependantsMask={ActivityPlanDependantsMask}"
         Return Await Me.GetModelListAsync(Of Tortenix.Xperios.Models.ActivityPlanModel)("ActivityPlan/GetActivityPlanModelListByLedgerCode", Uri).ConfigureAwait(False)
     End Function
 
     Public Async Function GetActivityPlanModelListByServiceTypeAsync(ServiceType As Guid, ActivityPlanDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of Tortenix.Xperios.Models.ActivityPlanModel))
-        Dim Uri As String = $"ServiceType={ServiceType}&ActivityPlanDependantsMask={ActivityPlanDependantsMask}		"
+        Dim Uri As String = $"ServiceType={ServiceType}&ActivityPlanDependantsMask={ActivityPlanDependantsMask}"
         Return Await Me.GetModelListAsync(Of Tortenix.Xperios.Models.ActivityPlanModel)("ActivityPlan/GetActivityPlanModelListByServiceType", Uri).ConfigureAwait(False)
     End Function
 
@@ -48,7 +48,7 @@ Partial Public Class ActivityPlanProxy
     End Function
 
     Public Async Function GetActivityPlanModelListByVATCodeAsync(VATCode As Guid, ActivityPlanDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of Tortenix.Xperios.Models.ActivityPlanModel))
-        Dim Uri As String = $"VATCode={VATCode}&ActivityPlanDependantsMask={ActivityPlanDependantsMask}		"
+        Dim Uri As String = $"VATCode={VATCode}&ActivityPlanDependantsMask={ActivityPlanDependantsMask}"
         Return Await Me.GetModelListAsync(Of Tortenix.Xperios.Models.ActivityPlanModel)("ActivityPlan/GetActivityPlanModelListByVATCode", Uri).ConfigureAwait(False)
     End Function
 
