@@ -107,7 +107,7 @@ Partial Public Class ActivityPlanProxy
 
 	Public Async Function GetActivityPlanModelListByCentreIDAsync(CentreID As System.Guid, ActivityPlanDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ActivityPlanModel))
 		Dim strArgs As String
-		strArgs = $"CentreID={CentreID}&ActivityPlanDependantsMask={ActivityPlanDependantsMask}		"
+		strArgs = $"CentreID={CentreID}&ActivityPlanDependantsMask={ActivityPlanDependantsMask}"
 		Return Await Me.GetModelListAsync(Of ActivityPlanModel)("ActivityPlan/GetActivityPlanModelListByCentreID", strArgs).ConfigureAwait(False)
 	End Function
 
