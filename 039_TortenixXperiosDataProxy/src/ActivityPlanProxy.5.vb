@@ -202,7 +202,7 @@ Partial Public Class ActivityPlanProxy
                                     'This record has been updated since the last sync with the webservice
                                     '====================================================================
                                     SQlite_UpdateRows.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    SQlite_UpdateRows.Parameters.AddWithValue("@LastSyncDateTime", abmRecord.LastSyncDateTime)
+                                    SQlite_UpdateRows.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", abmRecord.LastSyncDateTime))
                                 End If
 
                                 Await SQlite_UpdateRows.ExecuteNonQueryAsync
@@ -250,7 +250,7 @@ Partial Public Class ActivityPlanProxy
                                 Else
                                     'This record has been updated since the last sync with the webservice
                                     '====================================================================
-                                    SQlite_InsertRows.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    SQlite_InsertRows.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     SQlite_InsertRows.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", abmRecord.LastSyncDateTime))
                                 End If
 
@@ -260,9 +260,9 @@ Partial Public Class ActivityPlanProxy
                                 ctx.Success = False
                                 ctx.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 ctx.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQlite_InsertRows)
-                                ' Leaves the loop so no further plans are tried after a failed
-                                ' insert.
-                                Exit For
+                                ' Returns before Commit so no further plans are tried after a
+                                ' failed insert, and earlier writes from this call roll back.
+                                Return ctx
 
                             End Try
                         End If
@@ -273,7 +273,7 @@ Partial Public Class ActivityPlanProxy
                     ctx.Success = False
                     ctx.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     ctx.ErrorContext.AdditionalInformation = "Connection String : " & conn.Connection.ConnectionString
-
+                    Return ctx
                 End Try
 
                 ' Commits every update and insert made by the loop in one step.
