@@ -73,7 +73,12 @@ Partial Public Class ActivityRateChargeProxy
                     End If
                 End If
                 For Each str As String In ActivityRateChargeModel.GetCreateSQLite(Me.UseMasterDatabase)
-                    LocalDatabase.ExecuteLocalSQL(str, conn.Connection)
+                    Dim createRc = LocalDatabase.ExecuteLocalSQL(str, conn.Connection)
+                    If Not (createRc.Success) Then
+                        toreturn.Success = False
+                        toreturn.ErrorContext = createRc.ErrorContext
+                        Return toreturn
+                    End If
                 Next
                 ' False means the table was created during this call and holds no cached rows.
                 ' True means the existing table already matched ExpectedVersion.
@@ -226,7 +231,7 @@ Partial Public Class ActivityRateChargeProxy
                                                 cmd_Update.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             Else
                                                 cmd_Update.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                                cmd_Update.Parameters.AddWithValue("@LastSyncDateTime", mdl.LastSyncDateTime)
+                                                cmd_Update.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", mdl.LastSyncDateTime))
                                             End If
 
                                             Await cmd_Update.ExecuteNonQueryAsync
@@ -260,7 +265,7 @@ Partial Public Class ActivityRateChargeProxy
                                                 cmd_Insert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 cmd_Insert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             Else
-                                                cmd_Insert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                                cmd_Insert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                                 cmd_Insert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", mdl.LastSyncDateTime))
                                             End If
 
@@ -270,7 +275,7 @@ Partial Public Class ActivityRateChargeProxy
                                             toreturn.Success = False
                                             toreturn.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             toreturn.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmd_Insert)
-                                            Exit For
+                                            Return toreturn
                                         End Try
                                     End If
                                 Next
@@ -496,12 +501,12 @@ Partial Public Class ActivityRateChargeProxy
     End Function
 
     Public Async Function GetActivityRateChargeModelListByAcademicYearAsync(AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of ActivityRateChargeModel))
-        Dim Params = String.Format("AcademicYear={0}		", AcademicYear)
+        Dim Params = String.Format("AcademicYear={0}", AcademicYear)
         Return Await GetModelListAsync(Of ActivityRateChargeModel)("ActivityRateCharge/GetActivityRateChargeModelListByAcademicYear", Params).ConfigureAwait(False)
     End Function
 
     Public Async Function GetActivityRateChargeModelListByActivityRateAsync(ActivityRate As Guid) As Task(Of ServerModelListReplyContext(Of ActivityRateChargeModel))
-        Dim Params = String.Format("ActivityRate={0}		", ActivityRate)
+        Dim Params = String.Format("ActivityRate={0}", ActivityRate)
         Return Await GetModelListAsync(Of ActivityRateChargeModel)("ActivityRateCharge/GetActivityRateChargeModelListByActivityRate", Params).ConfigureAwait(False)
     End Function
 
