@@ -235,7 +235,7 @@ Public Class AcademicYearProxy
                   sqlUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                 Else
                   sqlUpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                  sqlUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                  sqlUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                 End If
 
                 'Execute SQLite update
@@ -267,7 +267,7 @@ Public Class AcademicYearProxy
                   sqlInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                   sqlInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                 Else
-                  sqlInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                  sqlInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                   sqlInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                 End If
 
@@ -287,10 +287,11 @@ Public Class AcademicYearProxy
           DBReply.Success = False
           DBReply.ErrorContext = ProxyHelper.GetErrorContext(e, System.Reflection.MethodBase.GetCurrentMethod.ToString())
           DBReply.ErrorContext.AdditionalInformation = "Connection String : " & dbConnection.Connection.ConnectionString
+          Return DBReply
         End Try
 
-        ' If an update or insert fails, the method returns before this line, so disposing the uncommitted
-        ' transaction rolls back every row written earlier in this call.
+        ' If an update or insert fails, or the outer catch runs, the method returns before this line, so
+        ' disposing the uncommitted transaction rolls back every row written earlier in this call.
         DBTrans.Commit()
 
       End Using
