@@ -311,7 +311,7 @@ Public Class AcademicYearTermProxy
                                     updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     updateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    updateCommand.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                    updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
                                 Await updateCommand.ExecuteNonQueryAsync
 
@@ -357,7 +357,7 @@ Public Class AcademicYearTermProxy
                                     insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now) 'NB, even though the server has created the recor
+                                    insertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now)) 'NB, even though the server has created the recor
                                     insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime)) 'NB, even though the server has created the record it reall hasnt cleared the client records last sync date!
                                 End If
 
@@ -383,9 +383,8 @@ Public Class AcademicYearTermProxy
                     result.Success = False
                     result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     result.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
+                    Return result
                 End Try
-                ' Commit also runs after the outer Catch. Only the result, not the
-                ' transaction, carries the failure, so callers must check Success.
                 DbTransaction.Commit()
 
             End Using
@@ -616,7 +615,7 @@ Public Class AcademicYearTermProxy
     End Function
 
     Public Async Function GetAcademicYearTermModelListByAcademicYearAsync(AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of AcademicYearTermModel))
-        Dim UrlParamsTemplate As String = "AcademicYear={0}" & vbTab & vbTab
+        Dim UrlParamsTemplate As String = "AcademicYear={0}"
         Dim urlParams As String = String.Format(UrlParamsTemplate, AcademicYear)
         Dim rc = Await GetModelListAsync(Of AcademicYearTermModel)("AcademicYearTerm/GetAcademicYearTermModelListByAcademicYear", urlParams).ConfigureAwait(False) : Return rc
     End Function
