@@ -188,7 +188,7 @@ Partial Public Class ActivityCancelReasonProxy : Inherits TortenixBaseProxy
                                         updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     Else
                                         updateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                        updateCommand.Parameters.AddWithValue("@LastSyncDateTime", ActivityCancelReason.LastSyncDateTime)
+                                        updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ActivityCancelReason.LastSyncDateTime))
                                     End If
                                     Await updateCommand.ExecuteNonQueryAsync
                                 Catch ex As Exception
@@ -208,7 +208,7 @@ Partial Public Class ActivityCancelReasonProxy : Inherits TortenixBaseProxy
                                         insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                         insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     Else
-                                        insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                        insertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                         insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ActivityCancelReason.LastSyncDateTime))
                                     End If
                                     Await insertCommand.ExecuteNonQueryAsync
@@ -225,10 +225,11 @@ Partial Public Class ActivityCancelReasonProxy : Inherits TortenixBaseProxy
                         res.Success = False
                         res.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                         ' This catches errors outside the per-command handlers. It records the
-                        ' connection string, and the commit below still runs.
+                        ' connection string and returns without the commit below.
                         res.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
+                        Return res
                     End Try
-                    ' The fetch, update and insert failures above return before this line. Disposing the
+                    ' The fetch, update, insert and outer failures above return before this line. Disposing the
                     ' uncommitted transaction then rolls back every row written earlier in the
                     ' batch.
                     trans.Commit()
