@@ -63,7 +63,12 @@ Inherits TortenixBaseProxy
                 End If
                 ' Each statement of the create script runs on its own, on the same connection.
                 For Each sqlLine As String In AuditionApplicantItemModel.GetCreateSQLite(UseMasterDatabase)
-                    LocalDatabase.ExecuteLocalSQL(sqlLine, dc.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sqlLine, dc.Connection)
+                    If Not createReply.Success Then
+                        errorReply.Success = False
+                        errorReply.ErrorContext = createReply.ErrorContext
+                        Return errorReply
+                    End If
                 Next
                 ' False tells the caller that the table was rebuilt rather than found current.
                 errorReply.ReplyObject = False
@@ -108,15 +113,15 @@ Inherits TortenixBaseProxy
     ''' local rows' server state as the server sees it.
     ''' </summary>
     Public Async Function GetAuditionApplicantItemModelListByGenreAsync(Genre As Guid) As Threading.Tasks.Task(Of ServerModelListReplyContext(Of AuditionApplicantItemModel))
-        Dim webAPICall As String = String.Format("Genre={0}" & vbTab & vbTab, Genre)
+        Dim webAPICall As String = String.Format("Genre={0}", Genre)
         Return Await GetModelListAsync(Of AuditionApplicantItemModel)("AuditionApplicantItem/GetAuditionApplicantItemModelListByGenre", webAPICall).ConfigureAwait(False)
     End Function
     Public Async Function GetAuditionApplicantItemModelListByLearningDurationAsync(LearningDuration As Guid) As Threading.Tasks.Task(Of ServerModelListReplyContext(Of AuditionApplicantItemModel))
-        Dim webAPICall As String = String.Format("LearningDuration={0}" & vbTab & vbTab, LearningDuration)
+        Dim webAPICall As String = String.Format("LearningDuration={0}", LearningDuration)
         Return Await GetModelListAsync(Of AuditionApplicantItemModel)("AuditionApplicantItem/GetAuditionApplicantItemModelListByLearningDuration", webAPICall).ConfigureAwait(False)
     End Function
     Public Async Function GetAuditionApplicantItemModelListBySubjectAsync(Subject As Guid) As Threading.Tasks.Task(Of ServerModelListReplyContext(Of AuditionApplicantItemModel))
-        Dim webAPICall As String = String.Format("Subject={0}" & vbTab & vbTab, Subject)
+        Dim webAPICall As String = String.Format("Subject={0}", Subject)
         Return Await GetModelListAsync(Of AuditionApplicantItemModel)("AuditionApplicantItem/GetAuditionApplicantItemModelListBySubject", webAPICall).ConfigureAwait(False)
     End Function
     ''' <summary>
@@ -236,7 +241,7 @@ Inherits TortenixBaseProxy
                                             updateDataCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                         Else
                                             updateDataCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                            updateDataCommand.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                            updateDataCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                         End If
                                         Await updateDataCommand.ExecuteNonQueryAsync
                                     Catch ex As Exception
@@ -267,7 +272,7 @@ Inherits TortenixBaseProxy
                                             insertDataCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                             insertDataCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                         Else
-                                            insertDataCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                            insertDataCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             insertDataCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                         End If
                                         Await insertDataCommand.ExecuteNonQueryAsync
@@ -275,7 +280,7 @@ Inherits TortenixBaseProxy
                                         reply.Success = False
                                         reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                         reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertDataCommand)
-                                        Exit For
+                                        Return reply
                                     End Try
                                 End If
                             Next
@@ -283,6 +288,7 @@ Inherits TortenixBaseProxy
                             reply.Success = False
                             reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                             reply.ErrorContext.AdditionalInformation = "Connection String : " & dc.Connection.ConnectionString
+                            Return reply
                         End Try
                         dbTrans.Commit()
                     End Using
@@ -495,23 +501,23 @@ Inherits TortenixBaseProxy
         Return Await GetModelAsync(Of AuditionApplicantItemModel)("AuditionApplicantItem", webAPICall).ConfigureAwait(False)
     End Function
     Public Async Function GetAuditionApplicantItemModelListByAuditionApplicantAsync(AuditionApplicant As Guid) As Threading.Tasks.Task(Of ServerModelListReplyContext(Of AuditionApplicantItemModel))
-        Dim webAPICall As String = String.Format("AuditionApplicant={0}" & vbTab & vbTab, AuditionApplicant)
+        Dim webAPICall As String = String.Format("AuditionApplicant={0}", AuditionApplicant)
         Return Await GetModelListAsync(Of AuditionApplicantItemModel)("AuditionApplicantItem/GetAuditionApplicantItemModelListByAuditionApplicant", webAPICall).ConfigureAwait(False)
     End Function
     Public Async Function GetAuditionApplicantItemModelListByAuditionItemAsync(AuditionItem As Guid) As Threading.Tasks.Task(Of ServerModelListReplyContext(Of AuditionApplicantItemModel))
-        Dim webAPICall As String = String.Format("AuditionItem={0}" & vbTab & vbTab, AuditionItem)
+        Dim webAPICall As String = String.Format("AuditionItem={0}", AuditionItem)
         Return Await GetModelListAsync(Of AuditionApplicantItemModel)("AuditionApplicantItem/GetAuditionApplicantItemModelListByAuditionItem", webAPICall).ConfigureAwait(False)
     End Function
     Public Async Function GetAuditionApplicantItemModelListByExamBoardAsync(ExamBoard As Guid) As Threading.Tasks.Task(Of ServerModelListReplyContext(Of AuditionApplicantItemModel))
-        Dim webAPICall As String = String.Format("ExamBoard={0}" & vbTab & vbTab, ExamBoard)
+        Dim webAPICall As String = String.Format("ExamBoard={0}", ExamBoard)
         Return Await GetModelListAsync(Of AuditionApplicantItemModel)("AuditionApplicantItem/GetAuditionApplicantItemModelListByExamBoard", webAPICall).ConfigureAwait(False)
     End Function
     Public Async Function GetAuditionApplicantItemModelListByExamBoardGradeAsync(ExamBoardGrade As Guid) As Threading.Tasks.Task(Of ServerModelListReplyContext(Of AuditionApplicantItemModel))
-        Dim webAPICall As String = String.Format("ExamBoardGrade={0}" & vbTab & vbTab, ExamBoardGrade)
+        Dim webAPICall As String = String.Format("ExamBoardGrade={0}", ExamBoardGrade)
         Return Await GetModelListAsync(Of AuditionApplicantItemModel)("AuditionApplicantItem/GetAuditionApplicantItemModelListByExamBoardGrade", webAPICall).ConfigureAwait(False)
     End Function
     Public Async Function GetAuditionApplicantItemModelListByExamBoardGradeCurrentEstimateAsync(ExamBoardGradeCurrentEstimate As Guid) As Threading.Tasks.Task(Of ServerModelListReplyContext(Of AuditionApplicantItemModel))
-        Dim webAPICall As String = String.Format("ExamBoardGradeCurrentEstimate={0}" & vbTab & vbTab, ExamBoardGradeCurrentEstimate)
+        Dim webAPICall As String = String.Format("ExamBoardGradeCurrentEstimate={0}", ExamBoardGradeCurrentEstimate)
         Return Await GetModelListAsync(Of AuditionApplicantItemModel)("AuditionApplicantItem/GetAuditionApplicantItemModelListByExamBoardGradeCurrentEstimate", webAPICall).ConfigureAwait(False)
     End Function
 End Class
