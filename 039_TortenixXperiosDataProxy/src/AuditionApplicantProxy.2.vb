@@ -12,7 +12,7 @@ Partial Public Class AuditionApplicantProxy
         ' String.Format writes the Guid in its default 36-character hyphenated form and the mask
         ' as plain digits, so neither value needs URL encoding; a mask of 5 gives
         ' "AuditionApplicantDependantsMask=5".
-        Dim PostData As String = String.Format("DiscountCodeID={0}&AuditionApplicantDependantsMask={1}" & vbTab & vbTab, DiscountCodeID, AuditionApplicantDependantsMask)
+        Dim PostData As String = String.Format("DiscountCodeID={0}&AuditionApplicantDependantsMask={1}", DiscountCodeID, AuditionApplicantDependantsMask)
         ' ConfigureAwait(False) lets the rest of this method run off the caller's synchronization
         ' context, so a caller blocking on this task from a UI thread does not wait on itself.
         Dim Reply = Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByDiscountCodeID", PostData).ConfigureAwait(False)
@@ -26,7 +26,7 @@ Partial Public Class AuditionApplicantProxy
     ''' </summary>
     Public Async Function GetAuditionApplicantModelListByInvoiceTransIDAsync(InvoiceTransID As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
 
-        Dim PostData As String = String.Format("InvoiceTransID={0}&AuditionApplicantDependantsMask={1}" & vbTab & vbTab, InvoiceTransID, AuditionApplicantDependantsMask)
+        Dim PostData As String = String.Format("InvoiceTransID={0}&AuditionApplicantDependantsMask={1}", InvoiceTransID, AuditionApplicantDependantsMask)
         Dim Reply = Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByInvoiceTransID", PostData).ConfigureAwait(False)
         Return Reply
 
@@ -34,7 +34,7 @@ Partial Public Class AuditionApplicantProxy
 
     Public Async Function GetAuditionApplicantModelListByInterestSourceAsync(InterestSource As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
 
-        Dim PostData As String = String.Format("InterestSource={0}&AuditionApplicantDependantsMask={1}" & vbTab & vbTab, InterestSource, AuditionApplicantDependantsMask)
+        Dim PostData As String = String.Format("InterestSource={0}&AuditionApplicantDependantsMask={1}", InterestSource, AuditionApplicantDependantsMask)
         Dim Reply = Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByInterestSource", PostData).ConfigureAwait(False)
         Return Reply
 
@@ -42,7 +42,7 @@ Partial Public Class AuditionApplicantProxy
 
     Public Async Function GetAuditionApplicantModelListByLeaveReasonAsync(LeaveReason As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
 
-        Dim PostData As String = String.Format("LeaveReason={0}&AuditionApplicantDependantsMask={1}" & vbTab & vbTab, LeaveReason, AuditionApplicantDependantsMask)
+        Dim PostData As String = String.Format("LeaveReason={0}&AuditionApplicantDependantsMask={1}", LeaveReason, AuditionApplicantDependantsMask)
         Dim Reply = Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByLeaveReason", PostData).ConfigureAwait(False)
         Return Reply
 
@@ -50,7 +50,7 @@ Partial Public Class AuditionApplicantProxy
 
     Public Async Function GetAuditionApplicantModelListByAdditionalInformationFormAsync(AdditionalInformationForm As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
 
-        Dim PostData As String = String.Format("AdditionalInformationForm={0}&AuditionApplicantDependantsMask={1}" & vbTab & vbTab, AdditionalInformationForm, AuditionApplicantDependantsMask)
+        Dim PostData As String = String.Format("AdditionalInformationForm={0}&AuditionApplicantDependantsMask={1}", AdditionalInformationForm, AuditionApplicantDependantsMask)
         Dim Reply = Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByAdditionalInformationForm", PostData).ConfigureAwait(False)
         Return Reply
 
@@ -58,7 +58,7 @@ Partial Public Class AuditionApplicantProxy
 
     Public Async Function GetAuditionApplicantModelListByPupilIDAsync(PupilID As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
 
-        Dim PostData As String = String.Format("PupilID={0}&AuditionApplicantDependantsMask={1}" & vbTab & vbTab, PupilID, AuditionApplicantDependantsMask)
+        Dim PostData As String = String.Format("PupilID={0}&AuditionApplicantDependantsMask={1}", PupilID, AuditionApplicantDependantsMask)
         Dim Reply = Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByPupilID", PostData).ConfigureAwait(False)
         Return Reply
 
