@@ -11,7 +11,7 @@ Partial Public Class AuditionApplicantProxy
     Public Async Function GetAuditionApplicantModelListByRemissionAsync(Remission As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
         ' Guids interpolate in their default hyphenated form, and the mask is sent as its decimal
         ' integer value.
-        Dim subpath As String = $"Remission={Remission}&AuditionApplicantDependantsMask={AuditionApplicantDependantsMask}		"
+        Dim subpath As String = $"Remission={Remission}&AuditionApplicantDependantsMask={AuditionApplicantDependantsMask}"
         ' With ConfigureAwait(False), the rest of this method does not resume on the caller's
         ' synchronization context.
         Dim reply As ServerModelListReplyContext(Of AuditionApplicantModel) = Await Me.GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByRemission", subpath).ConfigureAwait(False)
@@ -19,7 +19,7 @@ Partial Public Class AuditionApplicantProxy
     End Function
 
     Public Async Function GetAuditionApplicantModelListBySubsidyAsync(Subsidy As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
-        Dim subpath As String = $"Subsidy={Subsidy}&AuditionApplicantDependantsMask={AuditionApplicantDependantsMask}		"
+        Dim subpath As String = $"Subsidy={Subsidy}&AuditionApplicantDependantsMask={AuditionApplicantDependantsMask}"
         Dim reply As ServerModelListReplyContext(Of AuditionApplicantModel) = Await Me.GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListBySubsidy", subpath).ConfigureAwait(False)
         Return reply
     End Function
@@ -35,7 +35,7 @@ Partial Public Class AuditionApplicantProxy
     End Function
 
     Public Async Function GetAuditionApplicantModelListByVATCodeAsync(VATCode As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
-        Dim subpath As String = $"VATCode={VATCode}&AuditionApplicantDependantsMask={AuditionApplicantDependantsMask}		"
+        Dim subpath As String = $"VATCode={VATCode}&AuditionApplicantDependantsMask={AuditionApplicantDependantsMask}"
         Dim reply As ServerModelListReplyContext(Of AuditionApplicantModel) = Await Me.GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByVATCode", subpath).ConfigureAwait(False)
         Return reply
     End Function
