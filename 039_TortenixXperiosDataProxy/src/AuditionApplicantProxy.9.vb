@@ -103,7 +103,7 @@ Partial Public Class AuditionApplicantProxy
         Return Await Me.GetModelAsync(Of AuditionApplicantModel)("AuditionApplicant", url).ConfigureAwait(False)
     End Function
     Public Async Function GetAuditionApplicantModelListByAuditionAsync(ByVal Audition As System.Guid, ByVal AuditionApplicantDependantsMask As Integer) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
-        Dim url As String = String.Format("Audition={0}&AuditionApplicantDependantsMask={1}" & vbTab & vbTab, Audition, AuditionApplicantDependantsMask)
+        Dim url As String = String.Format("Audition={0}&AuditionApplicantDependantsMask={1}", Audition, AuditionApplicantDependantsMask)
         Return Await Me.GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByAudition", url).ConfigureAwait(False)
     End Function
 
