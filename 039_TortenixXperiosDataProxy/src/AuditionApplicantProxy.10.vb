@@ -23,7 +23,7 @@ Partial Public Class AuditionApplicantProxy
 
         ' No URL escaping is needed because a Guid formats as hex digits and hyphens and an
         ' Integer as digits.
-        Dim params As String = String.Format("Booker={0}&AuditionApplicantDependantsMask={1}" & vbTab & vbTab, Booker, AuditionApplicantDependantsMask)
+        Dim params As String = String.Format("Booker={0}&AuditionApplicantDependantsMask={1}", Booker, AuditionApplicantDependantsMask)
         ' ConfigureAwait(False) avoids resuming on the caller's context.
         Return Await Me.GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByBooker", params).ConfigureAwait(False)
     End Function
@@ -35,7 +35,7 @@ Partial Public Class AuditionApplicantProxy
                                                                     ByVal AuditionApplicantDependantsMask As Integer) _
         As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
 
-        Dim params As String = String.Format("Bursary1={0}&AuditionApplicantDependantsMask={1}" & vbTab & vbTab, Bursary1, AuditionApplicantDependantsMask)
+        Dim params As String = String.Format("Bursary1={0}&AuditionApplicantDependantsMask={1}", Bursary1, AuditionApplicantDependantsMask)
         Return Await Me.GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByBursary1", params).ConfigureAwait(False)
     End Function
 
