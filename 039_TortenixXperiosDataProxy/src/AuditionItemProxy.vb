@@ -66,6 +66,11 @@ Partial Public Class AuditionItemProxy
 				Dim sqlStmts As List(Of String) = AuditionItemModel.GetCreateSQLite(Me.UseMasterDatabase)
 				For Each sqlStmt As String In sqlStmts
 					Dim roRC As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sqlStmt, con.Connection)
+					If Not roRC.Success Then
+						sRetVal.Success = False
+						sRetVal.ErrorContext = roRC.ErrorContext
+						Return sRetVal
+					End If
 				Next
 				sRetVal.ReplyObject = False
 
@@ -193,7 +198,7 @@ Partial Public Class AuditionItemProxy
 									cmdUpd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 								Else
 									cmdUpd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-									cmdUpd.Parameters.AddWithValue("@LastSyncDateTime", AuditionItemModel.LastSyncDateTime)
+									cmdUpd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", AuditionItemModel.LastSyncDateTime))
 								End If
 								Dim iRecCnt As Integer = Await cmdUpd.ExecuteNonQueryAsync()
 							Catch ex As Exception
@@ -225,7 +230,7 @@ Partial Public Class AuditionItemProxy
 									cmdIns.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 									cmdIns.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 								Else
-									cmdIns.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+									cmdIns.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 									cmdIns.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", AuditionItemModel.LastSyncDateTime))
 								End If
 								Dim iRecCnt As Integer = Await cmdIns.ExecuteNonQueryAsync()
@@ -233,9 +238,9 @@ Partial Public Class AuditionItemProxy
 								sRetVal.Success = False
 								sRetVal.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
 								sRetVal.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdIns)
-								' Leaving the loop still reaches Commit, so items written before
-								' the failing insert are kept while the reply reports failure.
-								Exit For
+								' Returning here disposes the transaction without Commit, so rows
+								' written for earlier items in this call are rolled back.
+								Return sRetVal
 							End Try
 						End If
 					Next
@@ -244,9 +249,10 @@ Partial Public Class AuditionItemProxy
 					sRetVal.Success = False
 					sRetVal.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
 					sRetVal.ErrorContext.AdditionalInformation = "Connection String : " & con.Connection.ConnectionString
+					Return sRetVal
 				End Try
 
-				' Commit also runs after a failure caught by the outer handler.
+				' Commit runs only when every item was written.
 				trans.Commit()
 			End Using
 
@@ -426,7 +432,7 @@ Partial Public Class AuditionItemProxy
 	End Function
 	Public Async Function GetAuditionItemModelListByAuditionAsync(Audition As Guid) As Task(Of ServerModelListReplyContext(Of AuditionItemModel))
 		Dim sRetVal As ServerModelListReplyContext(Of AuditionItemModel)
-		Dim sbParam As String = String.Format("Audition={0}" & vbTab & vbTab, Audition)
+		Dim sbParam As String = String.Format("Audition={0}", Audition)
 		sRetVal = Await GetModelListAsync(Of AuditionItemModel)("AuditionItem/GetAuditionItemModelListByAudition", sbParam).ConfigureAwait(False)
 		Return sRetVal
 	End Function
