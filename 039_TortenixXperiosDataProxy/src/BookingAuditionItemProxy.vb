@@ -37,13 +37,13 @@ Partial Public Class BookingAuditionItemProxy
 
     Public Async Function GetBookingAuditionItemModelListByLearningDurationAsync(LearningDuration As Guid) As Task(Of ServerModelListReplyContext(Of BookingAuditionItemModel))
         ' A Guid interpolates in its default hyphenated 36-character form.
-        Dim QueryStringData As String = $"LearningDuration={LearningDuration}		"
+        Dim QueryStringData As String = $"LearningDuration={LearningDuration}"
         Dim ReturnData = Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByLearningDuration", QueryStringData).ConfigureAwait(False)
         Return ReturnData
     End Function
 
     Public Async Function GetBookingAuditionItemModelListBySubjectAsync(Subject As Guid) As Task(Of ServerModelListReplyContext(Of BookingAuditionItemModel))
-        Dim QueryStringData As String = $"Subject={Subject}		"
+        Dim QueryStringData As String = $"Subject={Subject}"
         Dim ReturnData = Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListBySubject", QueryStringData).ConfigureAwait(False)
         Return ReturnData
     End Function
@@ -97,27 +97,27 @@ Partial Public Class BookingAuditionItemProxy
         Return ReturnData
     End Function
     Public Async Function GetBookingAuditionItemModelListByBookingLineIDAsync(BookingLineID As Guid) As Task(Of ServerModelListReplyContext(Of BookingAuditionItemModel))
-        Dim QueryStringData As String = $"BookingLineID={BookingLineID}		"
+        Dim QueryStringData As String = $"BookingLineID={BookingLineID}"
         Dim ReturnData = Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByBookingLineID", QueryStringData).ConfigureAwait(False)
         Return ReturnData
     End Function
     Public Async Function GetBookingAuditionItemModelListByExamBoardAsync(ExamBoard As Guid) As Task(Of ServerModelListReplyContext(Of BookingAuditionItemModel))
-        Dim QueryStringData As String = $"ExamBoard={ExamBoard}		"
+        Dim QueryStringData As String = $"ExamBoard={ExamBoard}"
         Dim ReturnData = Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByExamBoard", QueryStringData).ConfigureAwait(False)
         Return ReturnData
     End Function
     Public Async Function GetBookingAuditionItemModelListByExamBoardGradeAsync(ExamBoardGrade As Guid) As Task(Of ServerModelListReplyContext(Of BookingAuditionItemModel))
-        Dim QueryStringData As String = $"ExamBoardGrade={ExamBoardGrade}		"
+        Dim QueryStringData As String = $"ExamBoardGrade={ExamBoardGrade}"
         Dim ReturnData = Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByExamBoardGrade", QueryStringData).ConfigureAwait(False)
         Return ReturnData
     End Function
     Public Async Function GetBookingAuditionItemModelListByExamBoardGradeCurrentEstimateAsync(ExamBoardGradeCurrentEstimate As Guid) As Task(Of ServerModelListReplyContext(Of BookingAuditionItemModel))
-        Dim QueryStringData As String = $"ExamBoardGradeCurrentEstimate={ExamBoardGradeCurrentEstimate}		"
+        Dim QueryStringData As String = $"ExamBoardGradeCurrentEstimate={ExamBoardGradeCurrentEstimate}"
         Dim ReturnData = Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByExamBoardGradeCurrentEstimate", QueryStringData).ConfigureAwait(False)
         Return ReturnData
     End Function
     Public Async Function GetBookingAuditionItemModelListByGenreAsync(Genre As Guid) As Task(Of ServerModelListReplyContext(Of BookingAuditionItemModel))
-        Dim QueryStringData As String = $"Genre={Genre}		"
+        Dim QueryStringData As String = $"Genre={Genre}"
         Dim ReturnData = Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByGenre", QueryStringData).ConfigureAwait(False)
         Return ReturnData
     End Function
