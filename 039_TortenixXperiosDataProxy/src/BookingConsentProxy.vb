@@ -48,21 +48,21 @@ Public Class BookingConsentProxy
     End Function
 
     Public Async Function GetBookingConsentModelListByBookingIDAsync(BookingID As Guid) As Task(Of ServerModelListReplyContext(Of BookingConsentModel))
-        Dim strUrl As String = $"BookingID={BookingID.ToString}		"
+        Dim strUrl As String = $"BookingID={BookingID.ToString}"
         Dim result As ServerModelListReplyContext(Of BookingConsentModel) = Await GetModelListAsync(Of BookingConsentModel)("BookingConsent/GetBookingConsentModelListByBookingID", strUrl).ConfigureAwait(False)
 
         Return result
     End Function
 
     Public Async Function GetBookingConsentModelListByBookingPupilAsync(BookingPupil As Guid) As Task(Of ServerModelListReplyContext(Of BookingConsentModel))
-        Dim strUrl As String = $"BookingPupil={BookingPupil.ToString}		"
+        Dim strUrl As String = $"BookingPupil={BookingPupil.ToString}"
         Dim result As ServerModelListReplyContext(Of BookingConsentModel) = Await GetModelListAsync(Of BookingConsentModel)("BookingConsent/GetBookingConsentModelListByBookingPupil", strUrl).ConfigureAwait(False)
 
         Return result
     End Function
 
     Public Async Function GetBookingConsentModelListByRequestConnectionIDAsync(RequestConnectionID As Guid) As Task(Of ServerModelListReplyContext(Of BookingConsentModel))
-        Dim strUrl As String = $"RequestConnectionID={RequestConnectionID.ToString}		"
+        Dim strUrl As String = $"RequestConnectionID={RequestConnectionID.ToString}"
         Dim result As ServerModelListReplyContext(Of BookingConsentModel) = Await GetModelListAsync(Of BookingConsentModel)("BookingConsent/GetBookingConsentModelListByRequestConnectionID", strUrl).ConfigureAwait(False)
 
         Return result
