@@ -36,7 +36,7 @@ Public Class BookingEvidenceProxy
     End Function
 
     Public Async Function GetBookingEvidenceModelListByBookingLineIDAsync(ByVal BookingLineID As Guid) As Task(Of ServerModelListReplyContext(Of BookingEvidenceModel))
-        Dim Data As String = $"BookingLineID={BookingLineID}{vbTab}{vbTab}"
+        Dim Data As String = $"BookingLineID={BookingLineID}"
         Return Await GetModelListAsync(Of BookingEvidenceModel)("BookingEvidence/GetBookingEvidenceModelListByBookingLineID", Data).ConfigureAwait(False)
     End Function
 
