@@ -43,7 +43,7 @@ Public Class BookingLineProxy
     ''' query string carries.
     ''' </summary>
     Public Async Function GetBookingLineModelListByBursary2Async(Bursary2 As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
-        Dim args As String = $"Bursary2={Bursary2}		"
+        Dim args As String = $"Bursary2={Bursary2}"
         ' ConfigureAwait(False) lets the continuation run on any thread. Nothing after the
         ' await touches caller context, so this is safe to keep.
         Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByBursary2", args).ConfigureAwait(False)
@@ -51,61 +51,61 @@ Public Class BookingLineProxy
     End Function
 
     Public Async Function GetBookingLineModelListByExamCentreAsync(ExamCentre As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
-        Dim args As String = $"ExamCentre={ExamCentre}		"
+        Dim args As String = $"ExamCentre={ExamCentre}"
         Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByExamCentre", args).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetBookingLineModelListByExamBoardGradeAsync(ExamBoardGrade As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
-        Dim args As String = $"ExamBoardGrade={ExamBoardGrade}		"
+        Dim args As String = $"ExamBoardGrade={ExamBoardGrade}"
         Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByExamBoardGrade", args).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetBookingLineModelListByExamSessionTimeSlotAsync(ExamSessionTimeSlot As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
-        Dim args As String = $"ExamSessionTimeSlot={ExamSessionTimeSlot}		"
+        Dim args As String = $"ExamSessionTimeSlot={ExamSessionTimeSlot}"
         Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByExamSessionTimeSlot", args).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetBookingLineModelListByParentBookingLineIDAsync(ParentBookingLineID As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
-        Dim args As String = $"ParentBookingLineID={ParentBookingLineID}		"
+        Dim args As String = $"ParentBookingLineID={ParentBookingLineID}"
         Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByParentBookingLineID", args).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetBookingLineModelListByAdditionalInformationFormAsync(AdditionalInformationForm As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
-        Dim args As String = $"AdditionalInformationForm={AdditionalInformationForm}		"
+        Dim args As String = $"AdditionalInformationForm={AdditionalInformationForm}"
         Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByAdditionalInformationForm", args).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetBookingLineModelListByResourceGroupAsync(ResourceGroup As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
-        Dim args As String = $"ResourceGroup={ResourceGroup}		"
+        Dim args As String = $"ResourceGroup={ResourceGroup}"
         Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByResourceGroup", args).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetBookingLineModelListByServiceTypeAsync(ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
-        Dim args As String = $"ServiceType={ServiceType}		"
+        Dim args As String = $"ServiceType={ServiceType}"
         Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByServiceType", args).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetBookingLineModelListBySubjectAsync(Subject As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
-        Dim args As String = $"Subject={Subject}		"
+        Dim args As String = $"Subject={Subject}"
         Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListBySubject", args).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetBookingLineModelListByTransferedFromAsync(TransferedFrom As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
-        Dim args As String = $"TransferedFrom={TransferedFrom}		"
+        Dim args As String = $"TransferedFrom={TransferedFrom}"
         Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByTransferedFrom", args).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetBookingLineModelListByVATCodeAsync(VATCode As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
-        Dim args As String = $"VATCode={VATCode}		"
+        Dim args As String = $"VATCode={VATCode}"
         Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByVATCode", args).ConfigureAwait(False)
         Return reply
     End Function
@@ -170,19 +170,19 @@ Public Class BookingLineProxy
     ''' Get List of Models
     ''' </summary>
     Public Async Function GetBookingLineModelListByAcademicYearAsync(AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
-        Dim args As String = $"AcademicYear={AcademicYear}		"
+        Dim args As String = $"AcademicYear={AcademicYear}"
         Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByAcademicYear", args).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetBookingLineModelListByActivityRateAsync(ActivityRate As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
-        Dim args As String = $"ActivityRate={ActivityRate}		"
+        Dim args As String = $"ActivityRate={ActivityRate}"
         Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByActivityRate", args).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetBookingLineModelListByAuditionTimeSlotAsync(AuditionTimeSlot As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
-        Dim args As String = $"AuditionTimeSlot={AuditionTimeSlot}		"
+        Dim args As String = $"AuditionTimeSlot={AuditionTimeSlot}"
         Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByAuditionTimeSlot", args).ConfigureAwait(False)
         Return reply
     End Function
@@ -192,13 +192,13 @@ Public Class BookingLineProxy
     ''' contents before editing and saving them with UpdateBookingLineModelListAsync.
     ''' </summary>
     Public Async Function GetBookingLineModelListByBookingIDAsync(BookingID As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
-        Dim args As String = $"BookingID={BookingID}		"
+        Dim args As String = $"BookingID={BookingID}"
         Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByBookingID", args).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetBookingLineModelListByBursary1Async(Bursary1 As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
-        Dim args As String = $"Bursary1={Bursary1}		"
+        Dim args As String = $"Bursary1={Bursary1}"
         Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByBursary1", args).ConfigureAwait(False)
         Return reply
     End Function
