@@ -87,23 +87,23 @@ Public Class BookingPupilProxy
 	End Function
 
 	Public Async Function GetBookingPupilModelListByBookingIDAsync(BookingID As Guid) As Task(Of ServerModelListReplyContext(Of BookingPupilModel))
-		Dim Parameters As String = $"BookingID={BookingID}		"
+		Dim Parameters As String = $"BookingID={BookingID}"
 		Return Await MyBase.GetModelListAsync(Of BookingPupilModel)("BookingPupil/GetBookingPupilModelListByBookingID", Parameters).ConfigureAwait(False)
 	End Function
 	Public Async Function GetBookingPupilModelListByContact1IDAsync(Contact1ID As Guid) As Task(Of ServerModelListReplyContext(Of BookingPupilModel))
-		Dim Parameters As String = $"Contact1ID={Contact1ID}		"
+		Dim Parameters As String = $"Contact1ID={Contact1ID}"
 		Return Await MyBase.GetModelListAsync(Of BookingPupilModel)("BookingPupil/GetBookingPupilModelListByContact1ID", Parameters).ConfigureAwait(False)
 	End Function
 	Public Async Function GetBookingPupilModelListByContact2IDAsync(Contact2ID As Guid) As Task(Of ServerModelListReplyContext(Of BookingPupilModel))
-		Dim Parameters As String = $"Contact2ID={Contact2ID}		"
+		Dim Parameters As String = $"Contact2ID={Contact2ID}"
 		Return Await MyBase.GetModelListAsync(Of BookingPupilModel)("BookingPupil/GetBookingPupilModelListByContact2ID", Parameters).ConfigureAwait(False)
 	End Function
 	Public Async Function GetBookingPupilModelListByGenderAsync(Gender As Guid) As Task(Of ServerModelListReplyContext(Of BookingPupilModel))
-		Dim Parameters As String = $"Gender={Gender}		"
+		Dim Parameters As String = $"Gender={Gender}"
 		Return Await MyBase.GetModelListAsync(Of BookingPupilModel)("BookingPupil/GetBookingPupilModelListByGender", Parameters).ConfigureAwait(False)
 	End Function
 	Public Async Function GetBookingPupilModelListByMedicalInformationFormAsync(MedicalInformationForm As Guid) As Task(Of ServerModelListReplyContext(Of BookingPupilModel))
-		Dim Parameters As String = $"MedicalInformationForm={MedicalInformationForm}		"
+		Dim Parameters As String = $"MedicalInformationForm={MedicalInformationForm}"
 		Return Await MyBase.GetModelListAsync(Of BookingPupilModel)("BookingPupil/GetBookingPupilModelListByMedicalInformationForm", Parameters).ConfigureAwait(False)
 	End Function
 End Class
