@@ -76,7 +76,12 @@ Partial Public Class ConsultationEventServiceTypeProxy
         ' Run the create script
         Dim SQL As List(Of String) = ConsultationEventServiceTypeModel.GetCreateSQLite(UseMasterDatabase)
         For Each v As String In SQL
-          LocalDatabase.ExecuteLocalSQL(v, db.Connection)
+          Dim createResult As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(v, db.Connection)
+          If Not createResult.Success Then
+            rVal.Success = False
+            rVal.ErrorContext = createResult.ErrorContext
+            Return rVal
+          End If
         Next
         ' False tells the caller that the table was recreated in this call.
         rVal.ReplyObject = False
@@ -120,35 +125,35 @@ Partial Public Class ConsultationEventServiceTypeProxy
 #Region "Web Methods"
 
   Public Async Function GetConsultationEventServiceTypeModelListByExamSessionAsync(ExamSession As Guid) As Task(Of ServerModelListReplyContext(Of ConsultationEventServiceTypeModel))
-    ' Every web method builds a single name=value pair followed by two tab characters. The Guid
-    ' uses its default hyphenated 36-character form.
-    Dim Params As String = $"ExamSession={ExamSession}{vbTab}{vbTab}"
+    ' Every web method builds a single name=value pair. The Guid uses its default hyphenated
+    ' 36-character form.
+    Dim Params As String = $"ExamSession={ExamSession}"
     ' ConfigureAwait(False) lets the await resume off the caller's context.
     Dim rVal As ServerModelListReplyContext(Of ConsultationEventServiceTypeModel) = Await GetModelListAsync(Of ConsultationEventServiceTypeModel)("ConsultationEventServiceType/GetConsultationEventServiceTypeModelListByExamSession",
                                                  Params).ConfigureAwait(False)
     Return rVal
   End Function
   Public Async Function GetConsultationEventServiceTypeModelListByGroupIDAsync(GroupID As Guid) As Task(Of ServerModelListReplyContext(Of ConsultationEventServiceTypeModel))
-    Dim Params As String = $"GroupID={GroupID}{vbTab}{vbTab}"
+    Dim Params As String = $"GroupID={GroupID}"
     Dim rVal As ServerModelListReplyContext(Of ConsultationEventServiceTypeModel) = Await GetModelListAsync(Of ConsultationEventServiceTypeModel)("ConsultationEventServiceType/GetConsultationEventServiceTypeModelListByGroupID",
                                                  Params).ConfigureAwait(False)
     Return rVal
   End Function
   Public Async Function GetConsultationEventServiceTypeModelListBySchoolIDAsync(SchoolID As Guid) As Task(Of ServerModelListReplyContext(Of ConsultationEventServiceTypeModel))
-    Dim Params As String = $"SchoolID={SchoolID}{vbTab}{vbTab}"
+    Dim Params As String = $"SchoolID={SchoolID}"
     Dim rVal As ServerModelListReplyContext(Of ConsultationEventServiceTypeModel) = Await GetModelListAsync(Of ConsultationEventServiceTypeModel)("ConsultationEventServiceType/GetConsultationEventServiceTypeModelListBySchoolID",
                                                  Params).ConfigureAwait(False)
     Return rVal
   End Function
   Public Async Function GetConsultationEventServiceTypeModelListByServiceTypeAsync(ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of ConsultationEventServiceTypeModel))
-    Dim Params As String = $"ServiceType={ServiceType}{vbTab}{vbTab}"
+    Dim Params As String = $"ServiceType={ServiceType}"
     Dim rVal As ServerModelListReplyContext(Of ConsultationEventServiceTypeModel) = Await GetModelListAsync(Of ConsultationEventServiceTypeModel)("ConsultationEventServiceType/GetConsultationEventServiceTypeModelListByServiceType",
                                                  Params).ConfigureAwait(False)
     Return rVal
   End Function
   Public Async Function GetConsultationEventServiceTypeModelListByServiceTypeCategoryAsync(ServiceTypeCategory As Byte) As Task(Of ServerModelListReplyContext(Of ConsultationEventServiceTypeModel))
     ' A Byte goes out as decimal text from 0 to 255.
-    Dim Params As String = $"ServiceTypeCategory={ServiceTypeCategory}{vbTab}{vbTab}"
+    Dim Params As String = $"ServiceTypeCategory={ServiceTypeCategory}"
     Dim rVal As ServerModelListReplyContext(Of ConsultationEventServiceTypeModel) = Await GetModelListAsync(Of ConsultationEventServiceTypeModel)("ConsultationEventServiceType/GetConsultationEventServiceTypeModelListByServiceTypeCategory",
                                                  Params).ConfigureAwait(False)
     Return rVal
