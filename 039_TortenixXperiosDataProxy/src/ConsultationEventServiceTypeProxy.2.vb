@@ -15,7 +15,7 @@ Partial Public Class ConsultationEventServiceTypeProxy
 
         ' Guid.ToString gives the hyphenated 36-character form, which becomes the value of the
         ' Study parameter.
-        Dim urlparams = $"Study={Study.ToString}" & vbTab & vbTab
+        Dim urlparams = $"Study={Study.ToString}"
 
         Return Await GetModelListAsync(Of ConsultationEventServiceTypeModel)("ConsultationEventServiceType/GetConsultationEventServiceTypeModelListByStudy", urlparams).ConfigureAwait(False)
 
@@ -24,7 +24,7 @@ Partial Public Class ConsultationEventServiceTypeProxy
     'ConsultationEventServiceType/GetConsultationEventServiceTypeModelListByTeacherID
     Public Async Function GetConsultationEventServiceTypeModelListByTeacherIDAsync(TeacherID As System.Guid) As Task(Of ServerModelListReplyContext(Of ConsultationEventServiceTypeModel))
 
-        Dim urlparams = $"TeacherID={TeacherID.ToString}" & vbTab & vbTab
+        Dim urlparams = $"TeacherID={TeacherID.ToString}"
 
         Return Await GetModelListAsync(Of ConsultationEventServiceTypeModel)("ConsultationEventServiceType/GetConsultationEventServiceTypeModelListByTeacherID", urlparams).ConfigureAwait(False)
 
@@ -98,7 +98,7 @@ Partial Public Class ConsultationEventServiceTypeProxy
 
 
         ' A single model is wrapped in a one-item list so it follows the same path as a list sync.
-        Return Await UpdateConsultationEventServiceTypeListToSyncAsync(RecordInSync, New List(Of ConsultationEventServiceTypeModel) From {ConsultationEventServiceTypeModel})
+        Return Await UpdateConsultationEventServiceTypeListToSyncAsync(RecordInSync, New List(Of ConsultationEventServiceTypeModel) From {ConsultationEventServiceTypeModel}).ConfigureAwait(False)
 
 
     End Function
