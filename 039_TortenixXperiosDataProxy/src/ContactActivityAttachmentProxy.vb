@@ -38,7 +38,7 @@ Public Class ContactActivityAttachmentProxy
 
     Public Async Function GetContactActivityAttachmentModelListByContactActivityAsync(ContactActivity As Guid) As Task(Of ServerModelListReplyContext(Of ContactActivityAttachmentModel))
         Dim URLParameters As String
-        URLParameters = $"ContactActivity={ContactActivity}		"
+        URLParameters = $"ContactActivity={ContactActivity}"
         Return Await GetModelListAsync(Of ContactActivityAttachmentModel)("ContactActivityAttachment/GetContactActivityAttachmentModelListByContactActivity", URLParameters).ConfigureAwait(False)
     End Function
 
