@@ -104,7 +104,7 @@ Public Class ContactActivityItemProxy
 	''' </summary>
 	''' <returns>A list of Contact Activity Item ModelS</returns>
 	Public Async Function GetContactActivityItemModelListByRecipientAsync(Recipient As Guid) As Task(Of ServerModelListReplyContext(Of ContactActivityItemModel))
-		Dim strParams = $"Recipient={Recipient}		"
+		Dim strParams = $"Recipient={Recipient}"
 
 		Return Await GetModelListAsync(Of ContactActivityItemModel)("ContactActivityItem/GetContactActivityItemModelListByRecipient", strParams).ConfigureAwait(False)
 
@@ -115,7 +115,7 @@ Public Class ContactActivityItemProxy
 	''' </summary>
 	''' <returns>A list of Contact Activity Item ModelS</returns>
 	Public Async Function GetContactActivityItemModelListByContactIDAsync(ContactID As Guid) As Task(Of ServerModelListReplyContext(Of ContactActivityItemModel))
-		Dim strParams = $"ContactID={ContactID}		"
+		Dim strParams = $"ContactID={ContactID}"
 
 		Return Await GetModelListAsync(Of ContactActivityItemModel)("ContactActivityItem/GetContactActivityItemModelListByContactID", strParams).ConfigureAwait(False)
 
@@ -127,7 +127,7 @@ Public Class ContactActivityItemProxy
 	''' <param name="ContactActivity">Returns all ContactActivityItemModels with a matching ContactActivity</param>
 	''' <returns>A list of ContactActivityItemModels from the API</returns>
 	Public Async Function GetContactActivityItemModelListByContactActivityAsync(ContactActivity As Guid) As Task(Of ServerModelListReplyContext(Of ContactActivityItemModel))
-		Dim strParams = $"ContactActivity={ContactActivity}		"
+		Dim strParams = $"ContactActivity={ContactActivity}"
 
 		Return Await GetModelListAsync(Of ContactActivityItemModel)("ContactActivityItem/GetContactActivityItemModelListByContactActivity", strParams).ConfigureAwait(False)
 	End Function
