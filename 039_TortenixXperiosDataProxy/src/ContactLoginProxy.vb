@@ -56,7 +56,7 @@ Public Class ContactLoginProxy
 #Region "GetModelListByContactID"
 
     Public Async Function [GetContactLoginModelListByContactIDAsync](ByVal ContactID As Guid) As Task(Of ServerModelListReplyContext(Of Models.ContactLoginModel))
-        Dim ParamsQuery = $"ContactID={ContactID}{vbTab}{vbTab}"
+        Dim ParamsQuery = $"ContactID={ContactID}"
         Return Await Me.GetModelListAsync(Of Models.ContactLoginModel)("ContactLogin/GetContactLoginModelListByContactID", ParamsQuery).ConfigureAwait(False)
     End Function
 
