@@ -46,7 +46,7 @@ Public Class ContactActivityEventProxy
     End Function
 
     Public Async Function GetContactActivityEventModelListByContactActivityItemAsync(ContactActivityItem As Guid) As Task(Of ServerModelListReplyContext(Of ContactActivityEventModel))
-        Dim aParams As String = String.Format("ContactActivityItem={0}		", ContactActivityItem)
+        Dim aParams As String = String.Format("ContactActivityItem={0}", ContactActivityItem)
         Dim reply As ServerModelListReplyContext(Of ContactActivityEventModel) = Await GetModelListAsync(Of ContactActivityEventModel)("ContactActivityEvent/GetContactActivityEventModelListByContactActivityItem", aParams).ConfigureAwait(False)
 
         Return reply
@@ -55,7 +55,7 @@ Public Class ContactActivityEventProxy
     Public Async Function GetContactActivityEventModelListByContactActivityItemEventDateTimeAsync(ContactActivityItem As Guid, EventDateTime As Date) As Task(Of ServerModelListReplyContext(Of ContactActivityEventModel))
         ' The quoted literals keep the separators fixed whatever the current culture is. Precision
         ' stops at milliseconds, e.g. 2024-01-05T09:30:15.123Z.
-        Dim aParams As String = String.Format("ContactActivityItem={0}&EventDateTime={1}", ContactActivityItem, EventDateTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"))
+        Dim aParams As String = String.Format("ContactActivityItem={0}&EventDateTime={1}", ContactActivityItem, EventDateTime.ToUniversalTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"))
         Dim reply As ServerModelListReplyContext(Of ContactActivityEventModel) = Await GetModelListAsync(Of ContactActivityEventModel)("ContactActivityEvent/GetContactActivityEventModelListByContactActivityItemEventDateTime", aParams).ConfigureAwait(False)
 
         Return reply
