@@ -31,7 +31,7 @@ Public Class ContactAssociationProxy
     ''' <summary>
     ''' Makes sure the local cache table exists at the expected version. A successful reply with
     ''' ReplyObject False means the table was (re)created. A failed reply comes from the version
-    ''' check, the existence check or the drop.
+    ''' check, the existence check, the drop or the create.
     ''' </summary>
     Public Function ValidateLocalTable() As ServerObjectReplyContext(Of Boolean)
         Dim replyContext As New ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
@@ -73,7 +73,12 @@ Public Class ContactAssociationProxy
                 End If
                 Dim CreateTableSQL As List(Of String) = ContactAssociationModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sql In CreateTableSQL
-                    LocalDatabase.ExecuteLocalSQL(sql, dbConn.Connection)
+                    Dim crc As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, dbConn.Connection)
+                    If crc.Success = False Then
+                        replyContext.Success = False
+                        replyContext.ErrorContext = crc.ErrorContext
+                        Return replyContext
+                    End If
                 Next
 
                 ' False tells the caller that the table was just created and is empty. True
@@ -154,7 +159,7 @@ Public Class ContactAssociationProxy
 
     Public Async Function SelectByEmailAsync(Organisation As Guid, Email As String) As Task(Of ServerModelListReplyContext(Of ContactAssociation_SelectByEmailModel))
 
-        Dim args As String = $"Organisation={Organisation}&Email={Email}"
+        Dim args As String = $"Organisation={Organisation}&Email={Uri.EscapeDataString(If(Email, ""))}"
 
         Dim ReplyContext As ServerModelListReplyContext(Of ContactAssociation_SelectByEmailModel) =
                                                            Await GetModelListAsync(Of ContactAssociation_SelectByEmailModel)("ContactAssociation/SelectByEmail",
@@ -165,7 +170,7 @@ Public Class ContactAssociationProxy
     End Function
 
     Public Async Function GetContactAssociationModelListByPersonaAsync(Persona As System.Guid) As Task(Of ServerModelListReplyContext(Of ContactAssociationModel))
-        Return Await GetModelListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationModelListByPersona", $"Persona={Persona}		").ConfigureAwait(False)
+        Return Await GetModelListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationModelListByPersona", $"Persona={Persona}").ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -304,7 +309,7 @@ Public Class ContactAssociationProxy
                                     updateCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     updateCMD.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    updateCMD.Parameters.AddWithValue("@LastSyncDateTime", ContactAssociationModel.LastSyncDateTime)
+                                    updateCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{ContactAssociationModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await updateCMD.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -334,7 +339,7 @@ Public Class ContactAssociationProxy
                                     insertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    insertCMD.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    insertCMD.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     insertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{ContactAssociationModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await insertCMD.ExecuteNonQueryAsync()
@@ -342,7 +347,7 @@ Public Class ContactAssociationProxy
                                 replyContext.Success = False
                                 replyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString())
                                 replyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCMD)
-                                Exit For
+                                Return replyContext
                             End Try
                         End If
                     Next
@@ -350,6 +355,7 @@ Public Class ContactAssociationProxy
                     replyContext.Success = False
                     replyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString())
                     replyContext.ErrorContext.AdditionalInformation = "Connection String : " & dbConn.Connection.ConnectionString
+                    Return replyContext
                 End Try
                 dbtrans.Commit()
             End Using
@@ -583,15 +589,15 @@ Public Class ContactAssociationProxy
     End Function
 
     Public Async Function GetContactAssociationModelListByChildContactIDAsync(ChildContactID As System.Guid) As Task(Of ServerModelListReplyContext(Of ContactAssociationModel))
-        Return Await GetModelListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationModelListByChildContactID", $"ChildContactID={ChildContactID}		").ConfigureAwait(False)
+        Return Await GetModelListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationModelListByChildContactID", $"ChildContactID={ChildContactID}").ConfigureAwait(False)
     End Function
 
     Public Async Function GetContactAssociationModelListByJobRoleAsync(JobRole As System.Guid) As Task(Of ServerModelListReplyContext(Of ContactAssociationModel))
-        Return Await GetModelListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationModelListByJobRole", $"JobRole={JobRole}		").ConfigureAwait(False)
+        Return Await GetModelListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationModelListByJobRole", $"JobRole={JobRole}").ConfigureAwait(False)
     End Function
 
     Public Async Function GetContactAssociationModelListByContactIDAsync(ContactID As System.Guid) As Task(Of ServerModelListReplyContext(Of ContactAssociationModel))
-        Return Await GetModelListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationModelListByContactID", $"ContactID={ContactID}		").ConfigureAwait(False)
+        Return Await GetModelListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationModelListByContactID", $"ContactID={ContactID}").ConfigureAwait(False)
     End Function
 
 
