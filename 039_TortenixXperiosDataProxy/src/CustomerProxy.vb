@@ -177,14 +177,14 @@ Public Partial Class CustomerProxy
     Public Async Function GetCustomerModelListByLastNameContactIDAsync(LastName As String, ContactID As Guid) As Task(Of ServerModelListReplyContext(Of CustomerModel))
         ' A Guid formats in its 36-character hyphenated form, giving for example
         ' LastName=Smith&ContactID=xxxxxxxx-xxxx-xxxx-xxxx-xxxxxxxxxxxx.
-        Dim Params As String = $"LastName={LastName}&ContactID={ContactID}"
+        Dim Params As String = $"LastName={Uri.EscapeDataString(If(LastName, ""))}&ContactID={ContactID}"
         Return Await Me.GetModelListAsync(Of CustomerModel)("Customer/GetCustomerModelListByLastNameContactID", Params).ConfigureAwait(False)
     End Function
     ''' <summary>
     ''' Used to create a customer modellist from a given post code
     ''' </summary>
     Public Async Function GetCustomerModelListByPostCodeAsync(PostCode As String) As Task(Of ServerModelListReplyContext(Of CustomerModel))
-        Dim Params As String = $"PostCode={PostCode}"
+        Dim Params As String = $"PostCode={Uri.EscapeDataString(If(PostCode, ""))}"
         Return Await Me.GetModelListAsync(Of CustomerModel)("Customer/GetCustomerModelListByPostCode", Params).ConfigureAwait(False)
     End Function
     ''' <summary>
@@ -198,14 +198,14 @@ Public Partial Class CustomerProxy
     ''' Used to create a customer modellist from an Town.
     ''' </summary>
     Public Async Function GetCustomerModelListByTownAsync(Town As String) As Task(Of ServerModelListReplyContext(Of CustomerModel))
-        Dim Params As String = $"Town={Town}"
+        Dim Params As String = $"Town={Uri.EscapeDataString(If(Town, ""))}"
         Return Await Me.GetModelListAsync(Of CustomerModel)("Customer/GetCustomerModelListByTown", Params).ConfigureAwait(False)
     End Function
     ''' <summary>
     ''' Used to create a customer modellist from an Email.
     ''' </summary>
     Public Async Function GetCustomerModelListByEmailAsync(Email As String) As Task(Of ServerModelListReplyContext(Of CustomerModel))
-        Dim Params As String = $"Email={Email}"
+        Dim Params As String = $"Email={Uri.EscapeDataString(If(Email, ""))}"
         Return Await Me.GetModelListAsync(Of CustomerModel)("Customer/GetCustomerModelListByEmail", Params).ConfigureAwait(False)
     End Function
 
