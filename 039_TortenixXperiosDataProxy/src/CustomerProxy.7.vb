@@ -20,7 +20,7 @@ Partial Public Class CustomerProxy
     End Function
 
     Public Async Function GetCustomerModelListByCustomerIDAsync(CustomerID As Guid) As Task(Of ServerModelListReplyContext(Of CustomerModel))
-        Dim Parms = $"CustomerID={CustomerID}" & vbTab & vbTab
+        Dim Parms = $"CustomerID={CustomerID}"
         Dim Reply = Await GetModelListAsync(Of CustomerModel)($"Customer/GetCustomerModelListByCustomerID", Parms).ConfigureAwait(False)
         Return Reply
     End Function
@@ -33,13 +33,13 @@ Partial Public Class CustomerProxy
 
     Public Async Function GetCustomerModelListByCustomerPrefixAsync(CustomerPrefix As String) As Task(Of ServerModelListReplyContext(Of CustomerModel))
         ' A Nothing prefix is interpolated as an empty string, giving "CustomerPrefix=".
-        Dim Parms = $"CustomerPrefix={CustomerPrefix}"
+        Dim Parms = $"CustomerPrefix={Uri.EscapeDataString(If(CustomerPrefix, ""))}"
         Dim Reply = Await GetModelListAsync(Of CustomerModel)($"Customer/GetCustomerModelListByCustomerPrefix", Parms).ConfigureAwait(False)
         Return Reply
     End Function
 
     Public Async Function GetCustomerModelListByCustomerSuffixAsync(CustomerSuffix As String) As Task(Of ServerModelListReplyContext(Of CustomerModel))
-        Dim Parms = $"CustomerSuffix={CustomerSuffix}"
+        Dim Parms = $"CustomerSuffix={Uri.EscapeDataString(If(CustomerSuffix, ""))}"
         Dim Reply = Await GetModelListAsync(Of CustomerModel)($"Customer/GetCustomerModelListByCustomerSuffix", Parms).ConfigureAwait(False)
         Return Reply
     End Function
@@ -47,7 +47,7 @@ Partial Public Class CustomerProxy
     Public Async Function GetCustomerModelListByContactNameContactIDAsync(ByVal ContactName As String, ByVal ContactID As Guid) As Task(Of ServerModelListReplyContext(Of CustomerModel))
         ' Name and identifier are joined with "&" in one string, so both are always sent together
         ' even when ContactName is empty.
-        Dim Parms = $"ContactName={ContactName}&ContactID={ContactID}"
+        Dim Parms = $"ContactName={Uri.EscapeDataString(If(ContactName, ""))}&ContactID={ContactID}"
         Dim Reply = Await GetModelListAsync(Of CustomerModel)($"Customer/GetCustomerModelListByContactNameContactID", Parms).ConfigureAwait(False)
         Return Reply
 
