@@ -25,7 +25,7 @@ Partial Public Class DLAdjustmentProxy
         ' The inner join drops any adjustment whose Debtor has no matching contact. If
         ' GoodsValue or VATValue is NULL, TransValue is NULL, so the conversion below throws
         ' and the reply fails.
-        Dim sql As String = "Select	tblDLAdjustment.TransNo, 		tblDLAdjustment.TransID, 		tblDLAdjustment.TransDate, 	    tblDLAdjustment.GoodsValue+tblDLAdjustment.VATValue TransValue, 		Individual, 		Title, 		FirstName, 		LastName, 		ContactName 	from tblDLAdjustment 	Inner join tblContact on tblDLAdjustment.Debtor=tblContact.ContactID 	where tblDLAdjustment.Status='P'"
+        Dim sql As String = "Select	tblDLAdjustment.TransNo, 		tblDLAdjustment.TransID, 		tblDLAdjustment.TransDate, 	    tblDLAdjustment.GoodsValue+tblDLAdjustment.VATValue TransValue, 		Individual, 		Title, 		FirstName, 		LastName, 		ContactName 	from tblDLAdjustment 	Inner join tblContact on tblDLAdjustment.Debtor=tblContact.ContactID 	where tblDLAdjustment.Status='P' and tblDLAdjustment.RecordDeleted = 0"
 
 
         'Open the connection
@@ -40,7 +40,7 @@ Partial Public Class DLAdjustmentProxy
 
                     cmd.CommandType = CommandType.Text
 
-                    Dim reader As SqliteDataReader = Await cmd.ExecuteReaderAsync
+                    Dim reader As SqliteDataReader = Await cmd.ExecuteReaderAsync.ConfigureAwait(False)
 
 
                     Using (reader)
@@ -111,22 +111,22 @@ Partial Public Class DLAdjustmentProxy
     ''' route and return a list.
     ''' </summary>
     Public Async Function GetDLAdjustmentModelListByAcademicYearAsync(AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of DLAdjustmentModel))
-        Dim param As String = $"AcademicYear={AcademicYear}		"
+        Dim param As String = $"AcademicYear={AcademicYear}"
         Return Await Me.GetModelListAsync(Of DLAdjustmentModel)("DLAdjustment/GetDLAdjustmentModelListByAcademicYear", param).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDLAdjustmentModelListByAcademicYearTermAsync(AcademicYearTerm As Guid) As Task(Of ServerModelListReplyContext(Of DLAdjustmentModel))
-        Dim param As String = $"AcademicYearTerm={AcademicYearTerm}		"
+        Dim param As String = $"AcademicYearTerm={AcademicYearTerm}"
         Return Await Me.GetModelListAsync(Of DLAdjustmentModel)("DLAdjustment/GetDLAdjustmentModelListByAcademicYearTerm", param).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDLAdjustmentModelListByActivityRateAsync(ActivityRate As Guid) As Task(Of ServerModelListReplyContext(Of DLAdjustmentModel))
-        Dim param As String = $"ActivityRate={ActivityRate}		"
+        Dim param As String = $"ActivityRate={ActivityRate}"
         Return Await Me.GetModelListAsync(Of DLAdjustmentModel)("DLAdjustment/GetDLAdjustmentModelListByActivityRate", param).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDLAdjustmentModelListByBursary1Async(Bursary1 As Guid) As Task(Of ServerModelListReplyContext(Of DLAdjustmentModel))
-        Dim param As String = $"Bursary1={Bursary1}		"
+        Dim param As String = $"Bursary1={Bursary1}"
         Return Await Me.GetModelListAsync(Of DLAdjustmentModel)("DLAdjustment/GetDLAdjustmentModelListByBursary1", param).ConfigureAwait(False)
     End Function
 
