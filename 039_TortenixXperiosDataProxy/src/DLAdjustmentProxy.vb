@@ -78,7 +78,12 @@ Partial Public Class DLAdjustmentProxy
 				' table name.
 				UpdateSQL = DLAdjustmentModel.GetCreateSQLite(Me.UseMasterDatabase)
 				For Each sql In UpdateSQL
-					LocalDatabase.ExecuteLocalSQL(sql, con.Connection)
+					CmdResult = LocalDatabase.ExecuteLocalSQL(sql, con.Connection)
+					If CmdResult.Success = False Then
+						ReturnValue.Success = False
+						ReturnValue.ErrorContext = CmdResult.ErrorContext
+						Return ReturnValue
+					End If
 				Next
 				'Indicate that this operation has resulted in a table update
 				ReturnValue.ReplyObject = False
@@ -184,7 +189,7 @@ Partial Public Class DLAdjustmentProxy
 	''' <param name="Bursary2"></param>
 	''' <returns>ServerModelListReplyContext(Of DLAdjustmentModel)</returns>
 	Public Async Function GetDLAdjustmentModelListByBursary2Async(Bursary2 As System.Guid) As Task(Of ServerModelListReplyContext(Of DLAdjustmentModel))
-		Dim Params As String = String.Format("Bursary2={0}		", Bursary2)
+		Dim Params As String = String.Format("Bursary2={0}", Bursary2)
 
 		Return Await Me.GetModelListAsync(Of DLAdjustmentModel)("DLAdjustment/GetDLAdjustmentModelListByBursary2", Params).ConfigureAwait(False)
 	End Function
@@ -196,7 +201,7 @@ Partial Public Class DLAdjustmentProxy
 	''' <param name="CreditReason"></param>
 	''' <returns>ServerModelListReplyContext(Of DLAdjustmentModel)</returns>
 	Public Async Function GetDLAdjustmentModelListByCreditReasonAsync(CreditReason As System.Guid) As Task(Of ServerModelListReplyContext(Of DLAdjustmentModel))
-		Dim Params As String = String.Format("CreditReason={0}		", CreditReason)
+		Dim Params As String = String.Format("CreditReason={0}", CreditReason)
 
 		Return Await Me.GetModelListAsync(Of DLAdjustmentModel)("DLAdjustment/GetDLAdjustmentModelListByCreditReason", Params).ConfigureAwait(False)
 	End Function
@@ -208,7 +213,7 @@ Partial Public Class DLAdjustmentProxy
 	''' <param name="Debtor"></param>
 	''' <returns>ServerModelListReplyContext(Of DLAdjustmentModel)</returns>
 	Public Async Function GetDLAdjustmentModelListByDebtorAsync(Debtor As System.Guid) As Task(Of ServerModelListReplyContext(Of DLAdjustmentModel))
-		Dim Params As String = String.Format("Debtor={0}		", Debtor)
+		Dim Params As String = String.Format("Debtor={0}", Debtor)
 
 		Return Await Me.GetModelListAsync(Of DLAdjustmentModel)("DLAdjustment/GetDLAdjustmentModelListByDebtor", Params).ConfigureAwait(False)
 	End Function
