@@ -17,10 +17,8 @@ Partial Public Class DLAdjustmentProxy
     Public Async Function GetDLAdjustmentModelListByDiscountCodeIDAsync(ByVal DiscountCodeID As Guid) As Task(Of ServerModelListReplyContext(Of DLAdjustmentModel))
         Dim Reply As ServerModelListReplyContext(Of DLAdjustmentModel) = Nothing
         Dim UrlHead As String = "DLAdjustment/GetDLAdjustmentModelListByDiscountCodeID"
-        ' A Guid formats as 36 hex digits and hyphens, so the value needs no URL escaping. The
-        ' two trailing tab characters are part of the string in every method here, so change
-        ' them in all methods or in none.
-        Dim Params As String = String.Format("DiscountCodeID={0}" & vbTab & vbTab, DiscountCodeID)
+        ' A Guid formats as 36 hex digits and hyphens, so the value needs no URL escaping.
+        Dim Params As String = String.Format("DiscountCodeID={0}", DiscountCodeID)
         ' ConfigureAwait(False) lets the method resume on any thread; nothing after the await
         ' depends on the caller's context.
         Reply = Await GetModelListAsync(Of DLAdjustmentModel)(UrlHead, Params).ConfigureAwait(False)
@@ -31,8 +29,8 @@ Partial Public Class DLAdjustmentProxy
         Dim Reply As ServerModelListReplyContext(Of DLAdjustmentModel) = Nothing
         Dim UrlHead As String = "DLAdjustment/GetDLAdjustmentModelListByDebtorInvoiceTransID"
         ' The two pairs are joined with an ampersand, Debtor first, e.g. "Debtor=<36
-        ' chars>&InvoiceTransID=<36 chars>" plus the two tabs.
-        Dim Params As String = String.Format("Debtor={0}&InvoiceTransID={1}" & vbTab & vbTab, Debtor, InvoiceTransID)
+        ' chars>&InvoiceTransID=<36 chars>".
+        Dim Params As String = String.Format("Debtor={0}&InvoiceTransID={1}", Debtor, InvoiceTransID)
         Reply = Await GetModelListAsync(Of DLAdjustmentModel)(UrlHead, Params).ConfigureAwait(False)
         Return Reply
     End Function
@@ -40,7 +38,7 @@ Partial Public Class DLAdjustmentProxy
     Public Async Function GetDLAdjustmentModelListByLedgerCodeAsync(ByVal LedgerCode As Guid) As Task(Of ServerModelListReplyContext(Of DLAdjustmentModel))
         Dim Reply As ServerModelListReplyContext(Of DLAdjustmentModel) = Nothing
         Dim UrlHead As String = "DLAdjustment/GetDLAdjustmentModelListByLedgerCode"
-        Dim Params As String = String.Format("LedgerCode={0}" & vbTab & vbTab, LedgerCode)
+        Dim Params As String = String.Format("LedgerCode={0}", LedgerCode)
         Reply = Await GetModelListAsync(Of DLAdjustmentModel)(UrlHead, Params).ConfigureAwait(False)
         Return Reply
     End Function
@@ -48,7 +46,7 @@ Partial Public Class DLAdjustmentProxy
     Public Async Function GetDLAdjustmentModelListByPupilIDAsync(ByVal PupilID As Guid) As Task(Of ServerModelListReplyContext(Of DLAdjustmentModel))
         Dim Reply As ServerModelListReplyContext(Of DLAdjustmentModel) = Nothing
         Dim UrlHead As String = "DLAdjustment/GetDLAdjustmentModelListByPupilID"
-        Dim Params As String = String.Format("PupilID={0}" & vbTab & vbTab, PupilID)
+        Dim Params As String = String.Format("PupilID={0}", PupilID)
         Reply = Await GetModelListAsync(Of DLAdjustmentModel)(UrlHead, Params).ConfigureAwait(False)
         Return Reply
     End Function
@@ -56,7 +54,7 @@ Partial Public Class DLAdjustmentProxy
     Public Async Function GetDLAdjustmentModelListByRemissionAsync(ByVal Remission As Guid) As Task(Of ServerModelListReplyContext(Of DLAdjustmentModel))
         Dim Reply As ServerModelListReplyContext(Of DLAdjustmentModel) = Nothing
         Dim UrlHead As String = "DLAdjustment/GetDLAdjustmentModelListByRemission"
-        Dim Params As String = String.Format("Remission={0}" & vbTab & vbTab, Remission)
+        Dim Params As String = String.Format("Remission={0}", Remission)
         Reply = Await GetModelListAsync(Of DLAdjustmentModel)(UrlHead, Params).ConfigureAwait(False)
         Return Reply
     End Function
@@ -64,7 +62,7 @@ Partial Public Class DLAdjustmentProxy
     Public Async Function GetDLAdjustmentModelListByServiceTypeAsync(ByVal ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of DLAdjustmentModel))
         Dim Reply As ServerModelListReplyContext(Of DLAdjustmentModel) = Nothing
         Dim UrlHead As String = "DLAdjustment/GetDLAdjustmentModelListByServiceType"
-        Dim Params As String = String.Format("ServiceType={0}" & vbTab & vbTab, ServiceType)
+        Dim Params As String = String.Format("ServiceType={0}", ServiceType)
         Reply = Await GetModelListAsync(Of DLAdjustmentModel)(UrlHead, Params).ConfigureAwait(False)
         Return Reply
     End Function
