@@ -8,13 +8,13 @@ Partial Public Class DLAdjustmentProxy
 #Region "Get.."
 
   ''' <summary>
-  ''' The parameter string is "Name=value" followed by two tab characters.
+  ''' The parameter string is "Name=value".
   ''' </summary>
   Public Async Function GetDLAdjustmentModelListBySubsidyAsync(Subsidy As Guid) As Task(Of ServerModelListReplyContext(Of DLAdjustmentModel))
 
     '  Get Reply
 
-    Dim strParameters As String = String.Format("Subsidy={0}" & vbTab & vbTab, Subsidy)
+    Dim strParameters As String = String.Format("Subsidy={0}", Subsidy)
     Dim strUrl = "DLAdjustment/GetDLAdjustmentModelListBySubsidy"
 
     Return Await GetModelListAsync(Of DLAdjustmentModel)(strUrl, strParameters).ConfigureAwait(False)
@@ -25,7 +25,7 @@ Partial Public Class DLAdjustmentProxy
 
     '  Get Reply
 
-    Dim strParameters As String = String.Format("CreatedBy={0}" & vbTab & vbTab, CreatedBy)
+    Dim strParameters As String = String.Format("CreatedBy={0}", CreatedBy)
     Dim strUrl = "DLAdjustment/GetDLAdjustmentModelListByCreatedBy"
 
     Return Await GetModelListAsync(Of DLAdjustmentModel)(strUrl, strParameters).ConfigureAwait(False)
@@ -36,7 +36,7 @@ Partial Public Class DLAdjustmentProxy
 
     '  Get Reply
 
-    Dim strParameters As String = String.Format("AuthorisedBy={0}" & vbTab & vbTab, AuthorisedBy)
+    Dim strParameters As String = String.Format("AuthorisedBy={0}", AuthorisedBy)
     Dim strUrl = "DLAdjustment/GetDLAdjustmentModelListByAuthorisedBy"
 
     Return Await GetModelListAsync(Of DLAdjustmentModel)(strUrl, strParameters).ConfigureAwait(False)
@@ -47,7 +47,7 @@ Partial Public Class DLAdjustmentProxy
 
     '  Get Reply
 
-    Dim strParameters As String = String.Format("VATCode={0}" & vbTab & vbTab, VATCode)
+    Dim strParameters As String = String.Format("VATCode={0}", VATCode)
     Dim strUrl = "DLAdjustment/GetDLAdjustmentModelListByVATCode"
 
     Return Await GetModelListAsync(Of DLAdjustmentModel)(strUrl, strParameters).ConfigureAwait(False)
