@@ -36,7 +36,7 @@ Partial Public Class DLAdjustmentProxy
 
         ' Wraps the one record in a single-item list so it takes the same update path as a
         ' batch; the reply is that call's reply unchanged.
-        Return Await UpdateDLAdjustmentListToSyncAsync(RecordInSync, New List(Of DLAdjustmentModel) From {DLAdjustmentModel})
+        Return Await UpdateDLAdjustmentListToSyncAsync(RecordInSync, New List(Of DLAdjustmentModel) From {DLAdjustmentModel}).ConfigureAwait(False)
 
     End Function
 
