@@ -4,21 +4,20 @@ Imports Tortenix.Xperios.Models
 Partial Public Class DLInvoiceLineProxy
     Inherits TortenixBaseProxy
     Public Async Function GetDLInvoiceLineModelListByServiceTypeAsync(ByVal ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of DLInvoiceLineModel))
-        Dim ParaList As String = String.Format("ServiceType={0}" & vbTab & vbTab, ServiceType)
+        Dim ParaList As String = String.Format("ServiceType={0}", ServiceType)
         Return Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByServiceType", ParaList).ConfigureAwait(False)
     End Function
     Public Async Function GetDLInvoiceLineModelListBySubsidyAsync(ByVal Subsidy As Guid) As Task(Of ServerModelListReplyContext(Of DLInvoiceLineModel))
-        Dim ParaList As String = String.Format("Subsidy={0}" & vbTab & vbTab, Subsidy)
+        Dim ParaList As String = String.Format("Subsidy={0}", Subsidy)
         Return Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListBySubsidy", ParaList).ConfigureAwait(False)
     End Function
     Public Async Function GetDLInvoiceLineModelListByVATCodeAsync(ByVal VATCode As Guid) As Task(Of ServerModelListReplyContext(Of DLInvoiceLineModel))
-        Dim ParaList As String = String.Format("VATCode={0}" & vbTab & vbTab, VATCode)
+        Dim ParaList As String = String.Format("VATCode={0}", VATCode)
         Return Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByVATCode", ParaList).ConfigureAwait(False)
     End Function
     Public Async Function GetDLInvoiceLineModelListBySourceTypeSourceIDAsync(ByVal SourceType As Byte, ByVal SourceID As Guid?) As Task(Of ServerModelListReplyContext(Of DLInvoiceLineModel))
-        ' This query joins its two parameters with "&", while the single-key queries above end
-        ' theirs with two tabs. A SourceID of Nothing formats as an empty string and is sent as
-        ' "SourceID=".
+        ' This query joins its two parameters with "&". A SourceID of Nothing formats as an
+        ' empty string and is sent as "SourceID=".
         Dim ParaList As String = String.Format("SourceType={0}&SourceID={1}", SourceType, SourceID)
         Return Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListBySourceTypeSourceID", ParaList).ConfigureAwait(False)
     End Function
