@@ -40,9 +40,7 @@ Partial Public Class DLInvoiceLineProxy
         Dim sparams As String
 
 
-        ' Unlike the single-line lookup, each list query's parameter string ends with two tab
-        ' characters. Editing this format changes the exact text passed to GetModelListAsync.
-        sparams = String.Format("SubsidyTransLineID={0}" & vbTab & vbTab & "", SubsidyTransLineID)
+        sparams = String.Format("SubsidyTransLineID={0}", SubsidyTransLineID)
 
 
         ' This route names the server action itself, so renaming the method leaves the request
@@ -62,7 +60,7 @@ Partial Public Class DLInvoiceLineProxy
         Dim sparams As String
 
 
-        sparams = String.Format("ActivityRate={0}" & vbTab & vbTab & "", ActivityRate)
+        sparams = String.Format("ActivityRate={0}", ActivityRate)
 
 
         result = Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByActivityRate", sparams).ConfigureAwait(False)
@@ -80,7 +78,7 @@ Partial Public Class DLInvoiceLineProxy
         Dim sparams As String
 
 
-        sparams = String.Format("Bursary1={0}" & vbTab & vbTab & "", Bursary1)
+        sparams = String.Format("Bursary1={0}", Bursary1)
 
 
         result = Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByBursary1", sparams).ConfigureAwait(False)
@@ -98,7 +96,7 @@ Partial Public Class DLInvoiceLineProxy
         Dim sparams As String
 
 
-        sparams = String.Format("Bursary2={0}" & vbTab & vbTab & "", Bursary2)
+        sparams = String.Format("Bursary2={0}", Bursary2)
 
 
         result = Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByBursary2", sparams).ConfigureAwait(False)
@@ -116,7 +114,7 @@ Partial Public Class DLInvoiceLineProxy
         Dim sparams As String
 
 
-        sparams = String.Format("DiscountCodeID={0}" & vbTab & vbTab & "", DiscountCodeID)
+        sparams = String.Format("DiscountCodeID={0}", DiscountCodeID)
 
 
         result = Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByDiscountCodeID", sparams).ConfigureAwait(False)
