@@ -17,7 +17,7 @@ Partial Public Class DLInvoiceLineProxy
     Public Async Function UpdateDLInvoiceLineToSyncAsync(ByVal RecordInSync As Boolean, ByVal DLInvoiceLineModel As DLInvoiceLineModel) As Task(Of ServerReplyContext)
         ' A single invoice line is wrapped in a one-element list so it goes through the same
         ' update path as a batch.
-        Return Await UpdateDLInvoiceLineListToSyncAsync(RecordInSync, New List(Of DLInvoiceLineModel) From {DLInvoiceLineModel})
+        Return Await UpdateDLInvoiceLineListToSyncAsync(RecordInSync, New List(Of DLInvoiceLineModel) From {DLInvoiceLineModel}).ConfigureAwait(False)
     End Function
 
 #End Region
