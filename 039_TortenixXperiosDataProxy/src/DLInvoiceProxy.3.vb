@@ -61,7 +61,7 @@ Partial Public Class DLInvoiceProxy
 
 	Public Async Function UpdateDLInvoiceToSyncAsync(RecordInSync As Boolean, DLInvoiceModel As Models.DLInvoiceModel) As Task(Of ServerReplyContext)
 
-		Return Await Me.UpdateDLInvoiceListToSyncAsync(RecordInSync, New List(Of Models.DLInvoiceModel) From {DLInvoiceModel})
+		Return Await Me.UpdateDLInvoiceListToSyncAsync(RecordInSync, New List(Of Models.DLInvoiceModel) From {DLInvoiceModel}).ConfigureAwait(False)
 	End Function
 
 #End Region
