@@ -73,7 +73,12 @@ Public Class DashboardItemProxy
 
                 Dim queries As List(Of String) = DashboardItemModel.GetCreateSQLite(UseMasterDatabase)
                 For Each query As String In queries
-                    LocalDatabase.ExecuteLocalSQL(query, dbCon.Connection)
+                    Dim createResults As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(query, dbCon.Connection)
+                    If Not createResults.Success Then
+                        returnValue.Success = False
+                        returnValue.ErrorContext = createResults.ErrorContext
+                        Return returnValue
+                    End If
                 Next
                 ' False tells the caller the table was just created, so any rows it held before
                 ' are gone. True means the existing table was kept.
@@ -202,7 +207,7 @@ Public Class DashboardItemProxy
                                     UpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     UpdateSQL.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    UpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", DashboardItemModel.LastSyncDateTime)
+                                    UpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{DashboardItemModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await UpdateSQL.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -226,7 +231,7 @@ Public Class DashboardItemProxy
                                     InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
                                     InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{DashboardItemModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await InsertSQL.ExecuteNonQueryAsync()
@@ -234,7 +239,7 @@ Public Class DashboardItemProxy
                                 replyContext.Success = False
                                 replyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 replyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertSQL)
-                                Exit For
+                                Return replyContext
                             End Try
                         End If
                     Next
@@ -242,6 +247,7 @@ Public Class DashboardItemProxy
                     replyContext.Success = False
                     replyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     replyContext.ErrorContext.AdditionalInformation = "Connection String : " & DBCon.Connection.ConnectionString
+                    Return replyContext
                 End Try
                 tn.Commit()
             End Using
@@ -467,7 +473,7 @@ Public Class DashboardItemProxy
     ''' This fetches from the server every item tied to the given query. Nothing is written locally.
     ''' </summary>
     Public Async Function GetDashboardItemModelListByQueryIDAsync(QueryID As System.Guid) As Task(Of ServerModelListReplyContext(Of DashboardItemModel))
-        Dim QueryString As String = String.Format("QueryID={0}" & vbTab & vbTab, QueryID)
+        Dim QueryString As String = String.Format("QueryID={0}", QueryID)
         Return Await Me.GetModelListAsync(Of DashboardItemModel)("DashboardItem/GetDashboardItemModelListByQueryID", QueryString).ConfigureAwait(False)
     End Function
 
