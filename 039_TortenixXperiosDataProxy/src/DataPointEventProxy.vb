@@ -81,7 +81,12 @@ Public Class DataPointEventProxy
                 'now recreate the table
                 Dim SQLScript As List(Of String) = Models.DataPointEventModel.GetCreateSQLite(UseMasterDatabase)
                 For Each SQLString As String In SQLScript
-                    LocalDatabase.ExecuteLocalSQL(SQLString, dbConnectionContext.Connection)
+                    Dim createSQLContext As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQLString, dbConnectionContext.Connection)
+                    If createSQLContext.Success = False Then
+                        ModelReply.Success = False
+                        ModelReply.ErrorContext = createSQLContext.ErrorContext
+                        Return ModelReply
+                    End If
 
                 Next
 
@@ -218,7 +223,7 @@ Public Class DataPointEventProxy
 
                             Else
                                 updateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                updateCommand.Parameters.AddWithValue("@LastSyncDateTime", DataPointEventModel.LastSyncDateTime)
+                                updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DataPointEventModel.LastSyncDateTime))
                             End If
                             Try
                                 Await updateCommand.ExecuteNonQueryAsync
@@ -245,7 +250,7 @@ Public Class DataPointEventProxy
                                 insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                             Else
-                                insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                insertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DataPointEventModel.LastSyncDateTime))
                             End If
 
@@ -256,12 +261,10 @@ Public Class DataPointEventProxy
                                 ModelReply.Success = False
                                 ModelReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 ModelReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCommand)
-                                ' An insert failure stops the loop but does not return, so
-                                ' control reaches the Commit below and rows written earlier in
-                                ' this batch are kept. An existence or update failure returns
-                                ' before Commit instead, and disposing the uncommitted
-                                ' transaction rolls the whole batch back.
-                                Exit For
+                                ' As with an existence or update failure, this returns before
+                                ' Commit, and disposing the uncommitted transaction rolls the
+                                ' whole batch back.
+                                Return ModelReply
 
                             End Try
 
@@ -273,12 +276,9 @@ Public Class DataPointEventProxy
                     ModelReply.Success = False
                     ModelReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     ModelReply.ErrorContext.AdditionalInformation = "Connection String : " & dbConnectionContext.Connection.ConnectionString
-
+                    Return ModelReply
                 End Try
 
-                ' Commit runs even after the outer Catch has recorded an error, so whatever
-                ' succeeded is kept. Callers must check Success rather than assume nothing was
-                ' written.
                 dbTransaction.Commit()
             End Using
         End Using
@@ -534,13 +534,13 @@ Public Class DataPointEventProxy
 
 
     Public Async Function GetDataPointEventModelListByContactIDAsync(ByVal ContactID As Guid) As Task(Of ServerModelListReplyContext(Of DataPointEventModel))
-        Dim Args As String = $"ContactID={ContactID.ToString}{vbTab}{vbTab}"
+        Dim Args As String = $"ContactID={ContactID.ToString}"
         Dim ModelListReply As ServerModelListReplyContext(Of DataPointEventModel) = Await GetModelListAsync(Of DataPointEventModel)("DataPointEvent/GetDataPointEventModelListByContactID", Args).ConfigureAwait(False)
         Return ModelListReply
     End Function
 
     Public Async Function GetDataPointEventModelListByDataPointAsync(ByVal DataPoint As Guid) As Task(Of ServerModelListReplyContext(Of DataPointEventModel))
-        Dim Args As String = $"DataPoint={DataPoint.ToString}{vbTab}{vbTab}"
+        Dim Args As String = $"DataPoint={DataPoint.ToString}"
         Dim ModelListReply As ServerModelListReplyContext(Of DataPointEventModel) = Await GetModelListAsync(Of DataPointEventModel)("DataPointEvent/GetDataPointEventModelListByDataPoint", Args).ConfigureAwait(False)
         Return ModelListReply
     End Function
