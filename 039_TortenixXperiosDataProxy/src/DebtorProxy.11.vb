@@ -36,7 +36,7 @@ Partial Public Class DebtorProxy
                     x_Command.CommandType = CommandType.Text
                     ' The Guid is bound as its string form, so the query compares it as text.
                     x_Command.Parameters.AddWithValue("@Debtor", Debtor.ToString)
-                    Using x_Reader = Await x_Command.ExecuteReaderAsync()
+                    Using x_Reader = Await x_Command.ExecuteReaderAsync().ConfigureAwait(False)
                         While x_Reader.Read
                             Dim x_Model As New Debtor_SelectFinancialSummaryModel
                             ' CDec and CStr throw on a DBNull value. The catch then marks the
