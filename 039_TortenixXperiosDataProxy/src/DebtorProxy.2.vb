@@ -28,9 +28,9 @@ Partial Public Class DebtorProxy
     End Function
 
     Public Async Function [SelectSLATuitionAsync](ByVal SchoolID As Guid, ByVal AcademicYear As Guid, ByVal FinancialYear As Integer, ByVal ServiceType As Guid, ByVal Status As String) As Task(Of ServerModelListReplyContext(Of Debtor_SelectSLATuitionModel))
-        ' Status is placed into the query as given; a Nothing Status is formatted as an empty
-        ' string, so "Status=" is still sent with no value.
-        Dim args As String = String.Format("SchoolID={0}&AcademicYear={1}&FinancialYear={2}&ServiceType={3}&Status={4}", SchoolID, AcademicYear, FinancialYear, ServiceType, Status)
+        ' Status is URL-escaped; a Nothing Status is sent as an empty string, so "Status=" is
+        ' still sent with no value.
+        Dim args As String = String.Format("SchoolID={0}&AcademicYear={1}&FinancialYear={2}&ServiceType={3}&Status={4}", SchoolID, AcademicYear, FinancialYear, ServiceType, Uri.EscapeDataString(If(Status, "")))
         Return Await Me.GetModelListAsync(Of Debtor_SelectSLATuitionModel)("Debtor/SelectSLATuition", args).ConfigureAwait(False)
     End Function
 
