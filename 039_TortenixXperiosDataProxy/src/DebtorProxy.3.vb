@@ -68,7 +68,7 @@ Partial Public Class DebtorProxy
 
     Public Async Function GetDebtorModelListByDebtorAsync(ByVal Debtor As Guid) As Task(Of ServerModelListReplyContext(Of DebtorModel))
 
-        Dim Args = String.Format("Debtor={0}		",
+        Dim Args = String.Format("Debtor={0}",
                                  Debtor)
 
         Return Await Me.GetModelListAsync(Of DebtorModel)("Debtor/GetDebtorModelListByDebtor", Args).ConfigureAwait(False)
@@ -77,11 +77,11 @@ Partial Public Class DebtorProxy
 
     Public Async Function GetDebtorModelListByDDStartDateAsync(ByVal DDStartDate As DateTime?) As Task(Of ServerModelListReplyContext(Of DebtorModel))
 
-        ' Nothing still sends "DDStartDate=" with an empty value. The quoted separators keep
-        ' the current culture from changing them, and the value goes out with millisecond
-        ' precision.
+        ' Nothing still sends "DDStartDate=" with an empty value. The value is converted to UTC
+        ' to match its Z suffix, the quoted separators keep the current culture from changing
+        ' them, and the value goes out with millisecond precision.
         Dim Args = String.Format("DDStartDate={0}",
-                                 If(DDStartDate Is Nothing, "", CType(DDStartDate, DateTime).ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")))
+                                 If(DDStartDate Is Nothing, "", CType(DDStartDate, DateTime).ToUniversalTime().ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")))
 
         Return Await Me.GetModelListAsync(Of DebtorModel)("Debtor/GetDebtorModelListByDDStartDate", Args).ConfigureAwait(False)
 
