@@ -22,9 +22,9 @@ Partial Public Class DiaryProxy
     Dim sGetData As String
     Dim aTargetURL As String = "Diary/GetDiaryModelListByOriginalDiaryID"
     ' The Guid formats in its default "D" form, 36 lowercase hex digits with hyphens, so the value
-    ' needs no URL escaping. For example, "OriginalDiaryID=" (16 characters) plus 36 plus two tabs
-    ' gives a 54-character request string.
-    sGetData = String.Format("OriginalDiaryID={0}" & vbTab & vbTab, OriginalDiaryID)
+    ' needs no URL escaping. For example, "OriginalDiaryID=" (16 characters) plus 36 gives a
+    ' 52-character request string.
+    sGetData = String.Format("OriginalDiaryID={0}", OriginalDiaryID)
     ' ConfigureAwait(False) keeps the continuation off the caller's synchronization context, so a
     ' UI thread that blocks on this task does not deadlock.
     Return Await Me.GetModelListAsync(Of DiaryModel)(aTargetURL, sGetData).ConfigureAwait(False)
@@ -38,7 +38,7 @@ Partial Public Class DiaryProxy
   Public Async Function GetDiaryModelListByEventDelegateAsync(ByVal EventDelegate As Guid) As Task(Of ServerModelListReplyContext(Of DiaryModel))
     Dim sGetData As String
     Dim aTargetURL As String = "Diary/GetDiaryModelListByEventDelegate"
-    sGetData = String.Format("EventDelegate={0}" & vbTab & vbTab, EventDelegate)
+    sGetData = String.Format("EventDelegate={0}", EventDelegate)
     Return Await Me.GetModelListAsync(Of DiaryModel)(aTargetURL, sGetData).ConfigureAwait(False)
   End Function
 
@@ -50,7 +50,7 @@ Partial Public Class DiaryProxy
   Public Async Function GetDiaryModelListByGroupMemberIDAsync(ByVal GroupMemberID As Guid) As Task(Of ServerModelListReplyContext(Of DiaryModel))
     Dim sGetData As String
     Dim aTargetURL As String = "Diary/GetDiaryModelListByGroupMemberID"
-    sGetData = String.Format("GroupMemberID={0}" & vbTab & vbTab, GroupMemberID)
+    sGetData = String.Format("GroupMemberID={0}", GroupMemberID)
     Return Await Me.GetModelListAsync(Of DiaryModel)(aTargetURL, sGetData).ConfigureAwait(False)
   End Function
 
@@ -62,7 +62,7 @@ Partial Public Class DiaryProxy
   Public Async Function GetDiaryModelListByRegisterKeyAsync(ByVal RegisterKey As Guid) As Task(Of ServerModelListReplyContext(Of DiaryModel))
     Dim sGetData As String
     Dim aTargetURL As String = "Diary/GetDiaryModelListByRegisterKey"
-    sGetData = String.Format("RegisterKey={0}" & vbTab & vbTab, RegisterKey)
+    sGetData = String.Format("RegisterKey={0}", RegisterKey)
     Return Await Me.GetModelListAsync(Of DiaryModel)(aTargetURL, sGetData).ConfigureAwait(False)
   End Function
 
@@ -74,7 +74,7 @@ Partial Public Class DiaryProxy
   Public Async Function GetDiaryModelListBySchoolIDAsync(ByVal SchoolID As Guid) As Task(Of ServerModelListReplyContext(Of DiaryModel))
     Dim sGetData As String
     Dim aTargetURL As String = "Diary/GetDiaryModelListBySchoolID"
-    sGetData = String.Format("SchoolID={0}" & vbTab & vbTab, SchoolID)
+    sGetData = String.Format("SchoolID={0}", SchoolID)
     Return Await Me.GetModelListAsync(Of DiaryModel)(aTargetURL, sGetData).ConfigureAwait(False)
   End Function
 
@@ -86,8 +86,6 @@ Partial Public Class DiaryProxy
   Public Async Function SelectAttendanceBreakdownByActivityPlanYearAsync(ByVal ActivityPlanYear As Guid) As Task(Of ServerModelListReplyContext(Of Diary_SelectAttendanceBreakdownByActivityPlanYearModel))
     Dim sGetData As String
     Dim aTargetURL As String = "Diary/SelectAttendanceBreakdownByActivityPlanYear"
-    ' Unlike every diary list call in this class, this request string ends at the value with no
-    ' two trailing tab characters.
     sGetData = String.Format("ActivityPlanYear={0}", ActivityPlanYear)
     Return Await Me.GetModelListAsync(Of Diary_SelectAttendanceBreakdownByActivityPlanYearModel)(aTargetURL, sGetData).ConfigureAwait(False)
   End Function
@@ -100,9 +98,8 @@ Partial Public Class DiaryProxy
   Public Async Function GetDiaryModelListByTaskResultAsync(ByVal TaskResult As Guid) As Task(Of ServerModelListReplyContext(Of DiaryModel))
     Dim sGetData As String
     Dim aTargetURL As String = "Diary/GetDiaryModelListByTaskResult"
-    ' Same shape as the other diary list requests: name, equals sign, Guid, then two tab
-    ' characters.
-    sGetData = String.Format("TaskResult={0}" & vbTab & vbTab, TaskResult)
+    ' Same shape as the other diary list requests: name, equals sign, Guid.
+    sGetData = String.Format("TaskResult={0}", TaskResult)
     Return Await Me.GetModelListAsync(Of DiaryModel)(aTargetURL, sGetData).ConfigureAwait(False)
   End Function
 
