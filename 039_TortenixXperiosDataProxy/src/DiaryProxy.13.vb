@@ -34,7 +34,7 @@ Partial Public Class DiaryProxy
 
     Public Async Function UpdateDiaryToSyncAsync(ByVal RecordInSync As Boolean, ByVal DiaryModel As DiaryModel) As Task(Of ServerReplyContext)
         ' A single entry goes through the list path as a one-item list.
-        Return Await UpdateDiaryListToSyncAsync(RecordInSync, New List(Of DiaryModel) From {DiaryModel})
+        Return Await UpdateDiaryListToSyncAsync(RecordInSync, New List(Of DiaryModel) From {DiaryModel}).ConfigureAwait(False)
     End Function
 
 End Class
