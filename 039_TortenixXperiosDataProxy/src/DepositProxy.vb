@@ -72,7 +72,12 @@ Public Class DepositProxy
 
                 Dim Statements As List(Of String) = DepositModel.GetCreateSQLite(UseMasterDatabase)
                 For Each SQL As String In Statements
-                    LocalDatabase.ExecuteLocalSQL(SQL, con.Connection)
+                    Dim ccontext As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQL, con.Connection)
+                    If Not ccontext.Success Then
+                        rContext.Success = False
+                        rContext.ErrorContext = ccontext.ErrorContext
+                        Return rContext
+                    End If
                 Next
 
                 ' A False reply means the table was just created or rebuilt and holds no rows, so
@@ -207,7 +212,7 @@ JustReturn:
                                     updCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     updCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    updCommand.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                                    updCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
 
                                 Await updCommand.ExecuteNonQueryAsync
@@ -242,7 +247,7 @@ JustReturn:
                                     insCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    insCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    insCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     insCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
 
@@ -259,8 +264,14 @@ JustReturn:
                     rContext.Success = False
                     rContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     rContext.ErrorContext.AdditionalInformation = "Connection String : " & lCon.Connection.ConnectionString
+                Finally
+                    idCommand.Dispose()
+                    updCommand.Dispose()
+                    insCommand.Dispose()
                 End Try
-                lTran.Commit()
+                If rContext.Success Then
+                    lTran.Commit()
+                End If
             End Using
         End Using
 
@@ -471,17 +482,17 @@ JustReturn:
     End Function
 
     Public Async Function GetDepositModelListByCardTransactionAsync(CardTransaction As Guid) As Task(Of ServerModelListReplyContext(Of DepositModel))
-        Dim params As String = String.Format("CardTransaction={0}" & vbTab & vbTab, CardTransaction)
+        Dim params As String = String.Format("CardTransaction={0}", CardTransaction)
         Return Await GetModelListAsync(Of DepositModel)("Deposit/GetDepositModelListByCardTransaction", params).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDepositModelListByRefundCardTransactionAsync(RefundCardTransaction As Guid) As Task(Of ServerModelListReplyContext(Of DepositModel))
-        Dim params As String = String.Format("RefundCardTransaction={0}" & vbTab & vbTab, RefundCardTransaction)
+        Dim params As String = String.Format("RefundCardTransaction={0}", RefundCardTransaction)
         Return Await GetModelListAsync(Of DepositModel)("Deposit/GetDepositModelListByRefundCardTransaction", params).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDepositModelListByDebtorAsync(Debtor As Guid) As Task(Of ServerModelListReplyContext(Of DepositModel))
-        Dim params As String = String.Format("Debtor={0}" & vbTab & vbTab, Debtor)
+        Dim params As String = String.Format("Debtor={0}", Debtor)
         Return Await GetModelListAsync(Of DepositModel)("Deposit/GetDepositModelListByDebtor", params).ConfigureAwait(False)
     End Function
 
