@@ -86,7 +86,12 @@ Public Class DiscountCodeProxy
 				' create table
 				sqList = DiscountCodeModel.GetCreateSQLite(Me.UseMasterDatabase)
 				For Each sqItem As String In sqList
-					LocalDatabase.ExecuteLocalSQL(sqItem, Dbcon.Connection)
+					reply = LocalDatabase.ExecuteLocalSQL(sqItem, Dbcon.Connection)
+					If Not reply.Success Then
+						Retval.Success = False
+						Retval.ErrorContext = reply.ErrorContext
+						Return Retval
+					End If
 				Next
 				' False tells the caller that the table was created or recreated in this call and
 				' is now empty. True means it was already current.
@@ -138,13 +143,13 @@ Public Class DiscountCodeProxy
   'Server Methoids
 	Public Async Function GetDiscountCodeModelListByServiceTypeAsync(ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of DiscountCodeModel))
 		Dim urlPartial As String
-		urlPartial = $"ServiceType={ServiceType}		"
+		urlPartial = $"ServiceType={ServiceType}"
 		Return Await Me.GetModelListAsync(Of DiscountCodeModel)("DiscountCode/GetDiscountCodeModelListByServiceType", urlPartial).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetDiscountCodeModelListByDiscountCodeAsync(DiscountCode As String) As Task(Of ServerModelListReplyContext(Of DiscountCodeModel))
 		Dim urlPartial As String
-		urlPartial = $"DiscountCode={DiscountCode}"
+		urlPartial = $"DiscountCode={Uri.EscapeDataString(If(DiscountCode, ""))}"
 		Return Await Me.GetModelListAsync(Of DiscountCodeModel)("DiscountCode/GetDiscountCodeModelListByDiscountCode", urlPartial).ConfigureAwait(False)
 	End Function
 
@@ -281,7 +286,7 @@ Public Class DiscountCodeProxy
 									cmUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
 								Else
 									cmUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-									cmUpdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+									cmUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 								End If
 								Await cmUpdate.ExecuteNonQueryAsync()
 
@@ -314,7 +319,7 @@ Public Class DiscountCodeProxy
 									cmInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 									cmInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
 								Else
-									cmInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+									cmInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
 									cmInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 								End If
 								Await cmInsert.ExecuteNonQueryAsync()
@@ -334,7 +339,9 @@ Public Class DiscountCodeProxy
 					Retval.ErrorContext.AdditionalInformation = "Connection String : " & Dbcon.Connection.ConnectionString
 				End Try
 
-				Transaction.Commit()
+				If Retval.Success Then
+					Transaction.Commit()
+				End If
 			End Using
 		End Using
 		Return Retval
@@ -598,31 +605,31 @@ Public Class DiscountCodeProxy
 
 	Public Async Function GetDiscountCodeModelListByActivityLevelAsync(ActivityLevel As Guid) As Task(Of ServerModelListReplyContext(Of DiscountCodeModel))
 		Dim urlPartial As String
-		urlPartial = $"ActivityLevel={ActivityLevel}		"
+		urlPartial = $"ActivityLevel={ActivityLevel}"
 		Return Await Me.GetModelListAsync(Of DiscountCodeModel)("DiscountCode/GetDiscountCodeModelListByActivityLevel", urlPartial).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetDiscountCodeModelListByActivitySectionAsync(ActivitySection As Guid) As Task(Of ServerModelListReplyContext(Of DiscountCodeModel))
 		Dim urlPartial As String
-		urlPartial = $"ActivitySection={ActivitySection}		"
+		urlPartial = $"ActivitySection={ActivitySection}"
 		Return Await Me.GetModelListAsync(Of DiscountCodeModel)("DiscountCode/GetDiscountCodeModelListByActivitySection", urlPartial).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetDiscountCodeModelListByAuditionAsync(Audition As Guid) As Task(Of ServerModelListReplyContext(Of DiscountCodeModel))
 		Dim urlPartial As String
-		urlPartial = $"Audition={Audition}		"
+		urlPartial = $"Audition={Audition}"
 		Return Await Me.GetModelListAsync(Of DiscountCodeModel)("DiscountCode/GetDiscountCodeModelListByAudition", urlPartial).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetDiscountCodeModelListByEventIDAsync(EventID As Guid) As Task(Of ServerModelListReplyContext(Of DiscountCodeModel))
 		Dim urlPartial As String
-		urlPartial = $"EventID={EventID}		"
+		urlPartial = $"EventID={EventID}"
 		Return Await Me.GetModelListAsync(Of DiscountCodeModel)("DiscountCode/GetDiscountCodeModelListByEventID", urlPartial).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetDiscountCodeModelListByExamSessionAsync(ExamSession As Guid) As Task(Of ServerModelListReplyContext(Of DiscountCodeModel))
 		Dim urlPartial As String
-		urlPartial = $"ExamSession={ExamSession}		"
+		urlPartial = $"ExamSession={ExamSession}"
 		Return Await Me.GetModelListAsync(Of DiscountCodeModel)("DiscountCode/GetDiscountCodeModelListByExamSession", urlPartial).ConfigureAwait(False)
 	End Function
 
