@@ -104,7 +104,13 @@ Public Class EthnicGroupProxy
                 lstCreate = EthnicGroupModel.GetCreateSQLite(UseMasterDatabase)
                 'Run each create statement individually
                 For Each s In lstCreate
-                    LocalDatabase.ExecuteLocalSQL(s, dc.Connection)
+                    Dim srCreate As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(s, dc.Connection)
+
+                    If Not srCreate.Success Then
+                        srValidate.Success = False
+                        srValidate.ErrorContext = srCreate.ErrorContext
+                        Return srValidate
+                    End If
                 Next
 
                 ' False tells the caller the table was just created and holds none of its earlier
@@ -238,7 +244,7 @@ Public Class EthnicGroupProxy
                                     cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", EthnicGroupModel.LastSyncDateTime)
+                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{EthnicGroupModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
                                 Await cmdUpdate.ExecuteNonQueryAsync
@@ -266,7 +272,7 @@ Public Class EthnicGroupProxy
                                     cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{EthnicGroupModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
@@ -275,10 +281,9 @@ Public Class EthnicGroupProxy
                                 srReply.Success = False
                                 srReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 srReply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(cmdInsert)
-                                ' A failed insert only leaves the loop. Execution still reaches
-                                ' Commit, so rows written before the failure are kept, while the
-                                ' reply reports Success False.
-                                Exit For
+                                ' A failed insert returns before Commit, and all earlier writes
+                                ' in this call are rolled back.
+                                Return srReply
                             End Try
                         End If
 
@@ -288,10 +293,11 @@ Public Class EthnicGroupProxy
                     srReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     ' This catch records the connection string rather than a command.
                     srReply.ErrorContext.AdditionalInformation = "Connection String : " & dc.Connection.ConnectionString
+                    Return srReply
                 End Try
 
-                ' This is reached after success, after an insert failure and after the outer
-                ' catch. Only the update and existence-check failures skip it.
+                ' This is reached only after success. Every failure, including the outer catch,
+                ' returns before it, and the transaction rolls back.
                 SqlTransaction.Commit()
             End Using
         End Using
