@@ -33,12 +33,12 @@ Partial Public Class EventCategoryRelationshipProxy : Inherits TortenixBaseProxy
     Public Async Function GetEventCategoryRelationshipModelListByActivityCategoryAsync(ByVal ActivityCategory As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.EventCategoryRelationshipModel))
         Return Await GetModelListAsync(Of Tortenix.Xperios.Models.EventCategoryRelationshipModel) _
  ("EventCategoryRelationship/GetEventCategoryRelationshipModelListByActivityCategory", _
- String.Format("ActivityCategory={0}" & vbTab & vbTab, ActivityCategory)).ConfigureAwait(False)
+ String.Format("ActivityCategory={0}", ActivityCategory)).ConfigureAwait(False)
     End Function
     Public Async Function GetEventCategoryRelationshipModelListByEventIDAsync(ByVal EventID As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.EventCategoryRelationshipModel))
         Return Await GetModelListAsync(Of Tortenix.Xperios.Models.EventCategoryRelationshipModel) _
  ("EventCategoryRelationship/GetEventCategoryRelationshipModelListByEventID", _
- String.Format("EventID={0}" & vbTab & vbTab, EventID)).ConfigureAwait(False)
+ String.Format("EventID={0}", EventID)).ConfigureAwait(False)
     End Function
     Public Async Function UpdateEventCategoryRelationshipModelAsync(ByVal EventCategoryRelationshipModel As Tortenix.Xperios.Models.EventCategoryRelationshipModel) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim Reply As ServerReplyContext = Await UpdateModelAsync(Of Tortenix.Xperios.Models.EventCategoryRelationshipModel) _
