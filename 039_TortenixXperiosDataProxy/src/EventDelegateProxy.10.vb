@@ -15,7 +15,7 @@ Partial Public Class EventDelegateProxy
     End Function
 
     Public Async Function GetEventDelegateModelListByBursary1Async(Bursary1 As Guid) As Task(Of ServerModelListReplyContext(Of EventDelegateModel))
-        Dim header = $"Bursary1={Bursary1}		"
+        Dim header = $"Bursary1={Bursary1}"
         Return Await GetModelListAsync(Of EventDelegateModel)("EventDelegate/GetEventDelegateModelListByBursary1", header).ConfigureAwait(False)
     End Function
 
