@@ -12,10 +12,10 @@ Partial Public Class EventDelegateProxy
     ''' </summary>
     Public Async Function GetEventDelegateModelListByLeaveReasonAsync(LeaveReason As Guid) As Task(Of ServerModelListReplyContext(Of EventDelegateModel))
 
-        ' The Guid formats in its default hyphenated form, then two tab characters follow. For
-        ' example, "LeaveReason=" (12) plus 36 Guid characters plus 2 tabs gives 50 characters.
+        ' The Guid formats in its default hyphenated form. For example, "LeaveReason=" (12)
+        ' plus 36 Guid characters gives 48 characters.
         ' The other By… lookups build their strings the same way.
-        Dim strREQ_Into As String = String.Format("LeaveReason={0}" & vbTab & vbTab,
+        Dim strREQ_Into As String = String.Format("LeaveReason={0}",
                                                   LeaveReason)
 
         ' ConfigureAwait(False) lets the rest of the method run without the caller's
@@ -27,7 +27,7 @@ Partial Public Class EventDelegateProxy
 
     Public Async Function GetEventDelegateModelListByAdditionalInformationFormAsync(AdditionalInformationForm As Guid) As Task(Of ServerModelListReplyContext(Of EventDelegateModel))
 
-        Dim strREQ_Into As String = String.Format("AdditionalInformationForm={0}" & vbTab & vbTab,
+        Dim strREQ_Into As String = String.Format("AdditionalInformationForm={0}",
                                                   AdditionalInformationForm)
 
         Return Await GetModelListAsync(Of EventDelegateModel)("EventDelegate/GetEventDelegateModelListByAdditionalInformationForm",
@@ -38,8 +38,7 @@ Partial Public Class EventDelegateProxy
 
     Public Async Function SelectByEventAsync(EventID As Guid) As Task(Of ServerModelListReplyContext(Of EventDelegate_SelectByEventModel))
 
-        ' Unlike the other requests, this string has no trailing tab characters. The route and
-        ' reply model also differ from the By… lookups.
+        ' The route and reply model differ from the By… lookups.
         Dim strREQ_Into As String = String.Format("EventID={0}",
                                                   EventID)
 
@@ -50,7 +49,7 @@ Partial Public Class EventDelegateProxy
 
     Public Async Function GetEventDelegateModelListByPupilIDAsync(PupilID As Guid) As Task(Of ServerModelListReplyContext(Of EventDelegateModel))
 
-        Dim strREQ_Into As String = String.Format("PupilID={0}" & vbTab & vbTab,
+        Dim strREQ_Into As String = String.Format("PupilID={0}",
                                                   PupilID)
 
         Return Await GetModelListAsync(Of EventDelegateModel)("EventDelegate/GetEventDelegateModelListByPupilID",
@@ -60,7 +59,7 @@ Partial Public Class EventDelegateProxy
 
     Public Async Function GetEventDelegateModelListByRemissionAsync(Remission As Guid) As Task(Of ServerModelListReplyContext(Of EventDelegateModel))
 
-        Dim strREQ_Into As String = String.Format("Remission={0}" & vbTab & vbTab,
+        Dim strREQ_Into As String = String.Format("Remission={0}",
                                                   Remission)
 
         Return Await GetModelListAsync(Of EventDelegateModel)("EventDelegate/GetEventDelegateModelListByRemission",
@@ -70,7 +69,7 @@ Partial Public Class EventDelegateProxy
 
     Public Async Function GetEventDelegateModelListBySubsidyAsync(Subsidy As Guid) As Task(Of ServerModelListReplyContext(Of EventDelegateModel))
 
-        Dim strREQ_Into As String = String.Format("Subsidy={0}" & vbTab & vbTab,
+        Dim strREQ_Into As String = String.Format("Subsidy={0}",
                                                   Subsidy)
 
         Return Await GetModelListAsync(Of EventDelegateModel)("EventDelegate/GetEventDelegateModelListBySubsidy",
@@ -80,7 +79,7 @@ Partial Public Class EventDelegateProxy
 
     Public Async Function GetEventDelegateModelListByVATCodeAsync(VATCode As Guid) As Task(Of ServerModelListReplyContext(Of EventDelegateModel))
 
-        Dim strREQ_Into As String = String.Format("VATCode={0}" & vbTab & vbTab,
+        Dim strREQ_Into As String = String.Format("VATCode={0}",
                                                   VATCode)
 
         Return Await GetModelListAsync(Of EventDelegateModel)("EventDelegate/GetEventDelegateModelListByVATCode",
