@@ -76,7 +76,7 @@ Partial Public Class EventDelegateProxy
    Public Async Function UpdateEventDelegateToSyncAsync(RecordInSync As Boolean, EventDelegateModel As EventDelegateModel) As Task(Of ServerReplyContext)
 
       ' Wraps the single record in a one-item list so that it goes through the list sync path.
-      Return Await UpdateEventDelegateListToSyncAsync(RecordInSync, New List(Of EventDelegateModel)(New EventDelegateModel() {EventDelegateModel}))
+      Return Await UpdateEventDelegateListToSyncAsync(RecordInSync, New List(Of EventDelegateModel)(New EventDelegateModel() {EventDelegateModel})).ConfigureAwait(False)
 
    End Function
 
