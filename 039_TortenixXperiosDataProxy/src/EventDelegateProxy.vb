@@ -86,7 +86,12 @@ Partial Public Class EventDelegateProxy
 				' was checked and dropped.
 				Dim SQL As List(Of String) = EventDelegateModel.GetCreateSQLite(Me.UseMasterDatabase)
 				For Each s In SQL
-					LocalDatabase.ExecuteLocalSQL(s, Conn.Connection)
+					Dim srCreate As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(s, Conn.Connection)
+					If Not srCreate.Success Then
+						sre.Success = False
+						sre.ErrorContext = srCreate.ErrorContext
+						Return sre
+					End If
 				Next
 				' False tells the caller the table was just created and holds no cached rows
 				' yet.
@@ -259,7 +264,7 @@ Partial Public Class EventDelegateProxy
 	''' </summary>
 	Public Async Function GetEventDelegateModelListByBursary2Async(Bursary2 As Guid) As Task(Of ServerModelListReplyContext(Of EventDelegateModel))
 		Dim srl As ServerModelListReplyContext(Of EventDelegateModel)
-		Dim Argument As String = String.Format("Bursary2={0}		", Bursary2)
+		Dim Argument As String = String.Format("Bursary2={0}", Bursary2)
 
 		srl = Await GetModelListAsync(Of EventDelegateModel)("EventDelegate/GetEventDelegateModelListByBursary2", Argument).ConfigureAwait(False)
 
