@@ -81,7 +81,12 @@ Public Class EventEvidenceProxy
                 ' this class reads and writes.
                 Dim ControllerCreateSQL As List(Of String) = EventEvidenceModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sql In ControllerCreateSQL
-                    LocalDatabase.ExecuteLocalSQL(sql, Connection.Connection)
+                    Dim cr As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, Connection.Connection)
+                    If cr.Success = False Then
+                        lResponse.Success = False
+                        lResponse.ErrorContext = cr.ErrorContext
+                        Return lResponse
+                    End If
                 Next
                 lResponse.ReplyObject = False
             End If
@@ -201,7 +206,7 @@ Public Class EventEvidenceProxy
                                     UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", EventEvidenceModel.LastSyncDateTime)
+                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", EventEvidenceModel.LastSyncDateTime))
                                 End If
                                 Await UpdateCommand.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -225,7 +230,7 @@ Public Class EventEvidenceProxy
                                     InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", EventEvidenceModel.LastSyncDateTime))
                                 End If
                                 Await InsertCommand.ExecuteNonQueryAsync
@@ -233,10 +238,9 @@ Public Class EventEvidenceProxy
                                 lResponse.Success = False
                                 lResponse.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 lResponse.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCommand)
-                                ' Leaving the loop rather than returning still reaches Commit.
-                                ' Rows written before the failing insert are kept, and Success is
-                                ' False.
-                                Exit For
+                                ' As with the check, returning skips Commit, so rows already
+                                ' written in this batch are rolled back.
+                                Return lResponse
                             End Try
                         End If
                     Next
@@ -244,10 +248,9 @@ Public Class EventEvidenceProxy
                     lResponse.Success = False
                     lResponse.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     lResponse.ErrorContext.AdditionalInformation = "Connection String : " & Connection.Connection.ConnectionString
+                    Return lResponse
                 End Try
 
-                ' Also runs after the outer catch, so whatever was written before an exception is
-                ' committed.
                 Transaction.Commit()
             End Using
         End Using
@@ -465,7 +468,7 @@ Public Class EventEvidenceProxy
 
     Public Async Function GetEventEvidenceModelListByEventDelegateAsync(EventDelegate As Guid) As Task(Of ServerModelListReplyContext(Of EventEvidenceModel))
 
-        Dim Parms As String = String.Format("EventDelegate={0}		", EventDelegate)
+        Dim Parms As String = String.Format("EventDelegate={0}", EventDelegate)
         Return Await GetModelListAsync(Of EventEvidenceModel)("EventEvidence/GetEventEvidenceModelListByEventDelegate", Parms).ConfigureAwait(False)
 
     End Function
