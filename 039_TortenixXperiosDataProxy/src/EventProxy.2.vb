@@ -21,7 +21,7 @@ Partial Public Class EventProxy
 
         ' A Guid formats as hex digits and hyphens and an Integer as digits, so the query
         ' string needs no URL encoding. Key names must match the server's parameter names.
-        Dim Parameters As String = String.Format("LedgerCode={0}&EventDependantsMask={1}" & vbTab & vbTab, LedgerCode, EventDependantsMask)
+        Dim Parameters As String = String.Format("LedgerCode={0}&EventDependantsMask={1}", LedgerCode, EventDependantsMask)
 
         ' ConfigureAwait(False) lets this method finish without the caller's synchronization
         ' context. The caller's own Await still resumes on its context.
@@ -34,7 +34,7 @@ Partial Public Class EventProxy
     ''' </summary>
     Public Async Function GetEventModelListByAdditionalInformationFormAsync(ByVal AdditionalInformationForm As Guid, ByVal EventDependantsMask As Integer) As Threading.Tasks.Task(Of ServerModelListReplyContext(Of EventModel))
 
-        Dim Parameters As String = String.Format("AdditionalInformationForm={0}&EventDependantsMask={1}" & vbTab & vbTab, AdditionalInformationForm, EventDependantsMask)
+        Dim Parameters As String = String.Format("AdditionalInformationForm={0}&EventDependantsMask={1}", AdditionalInformationForm, EventDependantsMask)
 
         Return Await Me.GetModelListAsync(Of EventModel)("Event/GetEventModelListByAdditionalInformationForm", Parameters).ConfigureAwait(False)
 
@@ -45,7 +45,7 @@ Partial Public Class EventProxy
     ''' </summary>
     Public Async Function GetEventModelListByReportDisciplineAsync(ByVal ReportDiscipline As Guid, ByVal EventDependantsMask As Integer) As Threading.Tasks.Task(Of ServerModelListReplyContext(Of EventModel))
 
-        Dim Parameters As String = String.Format("ReportDiscipline={0}&EventDependantsMask={1}" & vbTab & vbTab, ReportDiscipline, EventDependantsMask)
+        Dim Parameters As String = String.Format("ReportDiscipline={0}&EventDependantsMask={1}", ReportDiscipline, EventDependantsMask)
 
         Return Await Me.GetModelListAsync(Of EventModel)("Event/GetEventModelListByReportDiscipline", Parameters).ConfigureAwait(False)
 
@@ -56,7 +56,7 @@ Partial Public Class EventProxy
     ''' </summary>
     Public Async Function GetEventModelListByServiceTypeAsync(ByVal ServiceType As Guid, ByVal EventDependantsMask As Integer) As Threading.Tasks.Task(Of ServerModelListReplyContext(Of EventModel))
 
-        Dim Parameters As String = String.Format("ServiceType={0}&EventDependantsMask={1}" & vbTab & vbTab, ServiceType, EventDependantsMask)
+        Dim Parameters As String = String.Format("ServiceType={0}&EventDependantsMask={1}", ServiceType, EventDependantsMask)
 
         Return Await Me.GetModelListAsync(Of EventModel)("Event/GetEventModelListByServiceType", Parameters).ConfigureAwait(False)
 
@@ -67,7 +67,7 @@ Partial Public Class EventProxy
     ''' </summary>
     Public Async Function GetEventModelListByPrimaryTeacherIDAsync(ByVal PrimaryTeacherID As Guid, ByVal EventDependantsMask As Integer) As Threading.Tasks.Task(Of ServerModelListReplyContext(Of EventModel))
 
-        Dim Parameters As String = String.Format("PrimaryTeacherID={0}&EventDependantsMask={1}" & vbTab & vbTab, PrimaryTeacherID, EventDependantsMask)
+        Dim Parameters As String = String.Format("PrimaryTeacherID={0}&EventDependantsMask={1}", PrimaryTeacherID, EventDependantsMask)
 
         Return Await Me.GetModelListAsync(Of EventModel)("Event/GetEventModelListByPrimaryTeacherID", Parameters).ConfigureAwait(False)
 
@@ -79,7 +79,7 @@ Partial Public Class EventProxy
     ''' </summary>
     Public Async Function GetEventModelListByCreatedByAsync(ByVal CreatedBy As Guid, ByVal EventDependantsMask As Integer) As Threading.Tasks.Task(Of ServerModelListReplyContext(Of EventModel))
 
-        Dim Parameters As String = String.Format("CreatedBy={0}&EventDependantsMask={1}" & vbTab & vbTab, CreatedBy, EventDependantsMask)
+        Dim Parameters As String = String.Format("CreatedBy={0}&EventDependantsMask={1}", CreatedBy, EventDependantsMask)
 
         Return Await Me.GetModelListAsync(Of EventModel)("Event/GetEventModelListByCreatedBy", Parameters).ConfigureAwait(False)
 
@@ -90,7 +90,7 @@ Partial Public Class EventProxy
     ''' </summary>
     Public Async Function GetEventModelListByApprovedByAsync(ByVal ApprovedBy As Guid, ByVal EventDependantsMask As Integer) As Threading.Tasks.Task(Of ServerModelListReplyContext(Of EventModel))
 
-        Dim Parameters As String = String.Format("ApprovedBy={0}&EventDependantsMask={1}" & vbTab & vbTab, ApprovedBy, EventDependantsMask)
+        Dim Parameters As String = String.Format("ApprovedBy={0}&EventDependantsMask={1}", ApprovedBy, EventDependantsMask)
 
         Return Await Me.GetModelListAsync(Of EventModel)("Event/GetEventModelListByApprovedBy", Parameters).ConfigureAwait(False)
 
