@@ -66,7 +66,12 @@ Public Class ExamBoardGradeProxy
                 ' The create statements run against a database where this table no longer exists.
                 createSQL = Models.ExamBoardGradeModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sql As String In createSQL
-                    LocalDatabase.ExecuteLocalSQL(sql, sqlDB.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, sqlDB.Connection)
+                    If Not createReply.Success Then
+                        tableReply.Success = False
+                        tableReply.ErrorContext = createReply.ErrorContext
+                        Return tableReply
+                    End If
                 Next
                 ' False tells the caller the table has just been created and holds no rows.
                 tableReply.ReplyObject = False
@@ -176,7 +181,7 @@ Public Class ExamBoardGradeProxy
                                     updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     updateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    updateCommand.Parameters.AddWithValue("@LastSyncDateTime", ExamBoardGradeModel.LastSyncDateTime)
+                                    updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ExamBoardGradeModel.LastSyncDateTime))
                                 End If
                                 Await updateCommand.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -197,7 +202,7 @@ Public Class ExamBoardGradeProxy
                                     insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    insertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ExamBoardGradeModel.LastSyncDateTime))
                                 End If
                                 Await insertCommand.ExecuteNonQueryAsync()
@@ -213,6 +218,7 @@ Public Class ExamBoardGradeProxy
                     replyContext.Success = False
                     replyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     replyContext.ErrorContext.AdditionalInformation = "Connection String : " & sqlDB.Connection.ConnectionString
+                    Return replyContext
                 End Try
                 sqlTransaction.Commit()
 
@@ -403,7 +409,7 @@ Public Class ExamBoardGradeProxy
         Return Await GetModelAsync(Of Models.ExamBoardGradeModel)("ExamBoardGrade", Arguments).ConfigureAwait(False)
     End Function
     Public Async Function GetExamBoardGradeModelListByExamBoardAsync(ExamBoard As Guid) As Task(Of ServerModelListReplyContext(Of Models.ExamBoardGradeModel))
-        Dim Arguments As String = $"ExamBoard={ExamBoard}" & vbTab & vbTab
+        Dim Arguments As String = $"ExamBoard={ExamBoard}"
         Return Await GetModelListAsync(Of Models.ExamBoardGradeModel)("ExamBoardGrade/GetExamBoardGradeModelListByExamBoard", Arguments).ConfigureAwait(False)
     End Function
     Public Async Function UpdateExamBoardGradeModelAsync(ExamBoardGradeModel As Models.ExamBoardGradeModel) As Task(Of ServerReplyContext)
