@@ -81,7 +81,8 @@ Partial Public Class ExamBoardSubjectProxy
                 ' The create statements run in the order GetCreateSQLite returns them, so a
                 ' table must come before anything that depends on it.
                 For Each mySQL In myCreateTableSQL
-                    LocalDatabase.ExecuteLocalSQL(mySQL, mySQLite.Connection)
+                    Dim myCSR As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(mySQL, mySQLite.Connection)
+                    If Not myCSR.Success Then mySR.Success = False : mySR.ErrorContext = myCSR.ErrorContext : Return mySR
                 Next
                 ' False tells the caller the table is new and empty.
                 mySR.ReplyObject = False
@@ -196,7 +197,7 @@ Partial Public Class ExamBoardSubjectProxy
                                     SqlInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     SqlInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    SqlInsert.Parameters.AddWithValue("@LastSyncDateTime", myItem.LastSyncDateTime)
+                                    SqlInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{myItem.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
 
@@ -218,7 +219,7 @@ Partial Public Class ExamBoardSubjectProxy
                                     SqlInsertIgnore.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     SqlInsertIgnore.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    SqlInsertIgnore.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    SqlInsertIgnore.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     SqlInsertIgnore.Parameters.AddWithValue("@LastSyncDateTime", $"{myItem.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
@@ -227,10 +228,9 @@ Partial Public Class ExamBoardSubjectProxy
                             Catch ex As Exception
                                 myFSR.Success = False : myFSR.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 myFSR.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SqlInsertIgnore)
-                                ' Exit For still reaches the Commit below. Items written
-                                ' before this one stay saved, and the error is reported in
-                                ' myFSR.
-                                Exit For
+                                ' As with the check, returning leaves the transaction
+                                ' uncommitted, so items written before this one roll back.
+                                Return myFSR
                             End Try
 
 
@@ -241,9 +241,10 @@ Partial Public Class ExamBoardSubjectProxy
                 Catch ex As Exception
                     myFSR.Success = False : myFSR.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     myFSR.ErrorContext.AdditionalInformation = $"Connection String : {mySQLite.Connection.ConnectionString}"
+                    Return myFSR
                 End Try
 
-                ' Reached after the loop completes, after Exit For, or after the outer catch.
+                ' Reached only after the loop completes.
                 mySQLiteTR.Commit()
             End Using
         End Using
@@ -464,12 +465,12 @@ Partial Public Class ExamBoardSubjectProxy
                                       myArgs).ConfigureAwait(False)
     End Function
     Public Async Function GetExamBoardSubjectModelListByExamBoardAsync(ExamBoard As Guid) As Task(Of ServerModelListReplyContext(Of ExamBoardSubjectModel))
-        Dim myArgs As String = $"ExamBoard={ExamBoard}{vbTab}{vbTab}"
+        Dim myArgs As String = $"ExamBoard={ExamBoard}"
         Return Await GetModelListAsync(Of ExamBoardSubjectModel)("ExamBoardSubject/GetExamBoardSubjectModelListByExamBoard",
                                       myArgs).ConfigureAwait(False)
     End Function
     Public Async Function GetExamBoardSubjectModelListBySubjectAsync(Subject As Guid) As Task(Of ServerModelListReplyContext(Of ExamBoardSubjectModel))
-        Dim myArgs As String = $"Subject={Subject}{vbTab}{vbTab}"
+        Dim myArgs As String = $"Subject={Subject}"
         Return Await GetModelListAsync(Of ExamBoardSubjectModel)("ExamBoardSubject/GetExamBoardSubjectModelListBySubject",
                                       myArgs).ConfigureAwait(False)
     End Function
