@@ -23,7 +23,7 @@ Partial Public Class ExamSessionApplicantProxy
             Using Cmd As New SqliteCommand(SQL, Con.Connection)
                 Try
                     Cmd.CommandType = CommandType.Text
-                    Using Reader As SqliteDataReader = Await Cmd.ExecuteReaderAsync
+                    Using Reader As SqliteDataReader = Await Cmd.ExecuteReaderAsync.ConfigureAwait(False)
 
                         While Reader.Read
                             ' Every task built by this query carries PupilActivityType 2.
@@ -82,7 +82,7 @@ Partial Public Class ExamSessionApplicantProxy
 
     Public Async Function GetExamSessionApplicantModelListByBursary1Async(Bursary1 As Guid) As Task(Of ServerModelListReplyContext(Of ExamSessionApplicantModel))
 
-        Dim Parameters As String = $"Bursary1={Bursary1}		"
+        Dim Parameters As String = $"Bursary1={Bursary1}"
 
         Return Await GetModelListAsync(Of ExamSessionApplicantModel)("ExamSessionApplicant/GetExamSessionApplicantModelListByBursary1", Parameters).ConfigureAwait(False)
 
@@ -90,7 +90,7 @@ Partial Public Class ExamSessionApplicantProxy
 
     Public Async Function GetExamSessionApplicantModelListByBursary2Async(Bursary2 As Guid) As Task(Of ServerModelListReplyContext(Of ExamSessionApplicantModel))
 
-        Dim Parameters As String = $"Bursary2={Bursary2}		"
+        Dim Parameters As String = $"Bursary2={Bursary2}"
 
         Return Await GetModelListAsync(Of ExamSessionApplicantModel)("ExamSessionApplicant/GetExamSessionApplicantModelListByBursary2", Parameters).ConfigureAwait(False)
 
@@ -98,7 +98,7 @@ Partial Public Class ExamSessionApplicantProxy
 
     Public Async Function GetExamSessionApplicantModelListByBookerAsync(Booker As Guid) As Task(Of ServerModelListReplyContext(Of ExamSessionApplicantModel))
 
-        Dim Parameters As String = $"Booker={Booker}		"
+        Dim Parameters As String = $"Booker={Booker}"
 
         Return Await GetModelListAsync(Of ExamSessionApplicantModel)("ExamSessionApplicant/GetExamSessionApplicantModelListByBooker", Parameters).ConfigureAwait(False)
 
