@@ -12,7 +12,7 @@ Partial Public Class ExamSessionApplicantProxy
         Dim reply As ServerModelListReplyContext(Of ExamSessionApplicantModel)
         Dim tempstring As String
 
-        tempstring = String.Format("InterestSource={0}" & vbTab & vbTab, InterestSource)
+        tempstring = String.Format("InterestSource={0}", InterestSource)
         ' ConfigureAwait(False) means the code after the await may run off the caller's
         ' context, so UI callers must marshal back themselves.
         reply = Await Me.GetModelListAsync(Of ExamSessionApplicantModel)("ExamSessionApplicant/GetExamSessionApplicantModelListByInterestSource", tempstring).ConfigureAwait(False)
@@ -23,7 +23,7 @@ Partial Public Class ExamSessionApplicantProxy
         Dim reply As ServerModelListReplyContext(Of ExamSessionApplicantModel)
         Dim tempstring As String
 
-        tempstring = String.Format("LeaveReason={0}" & vbTab & vbTab, LeaveReason)
+        tempstring = String.Format("LeaveReason={0}", LeaveReason)
         reply = Await Me.GetModelListAsync(Of ExamSessionApplicantModel)("ExamSessionApplicant/GetExamSessionApplicantModelListByLeaveReason", tempstring).ConfigureAwait(False)
         Return reply
     End Function
@@ -32,7 +32,7 @@ Partial Public Class ExamSessionApplicantProxy
         Dim reply As ServerModelListReplyContext(Of ExamSessionApplicantModel)
         Dim tempstring As String
 
-        tempstring = String.Format("AdditionalInformationForm={0}" & vbTab & vbTab, AdditionalInformationForm)
+        tempstring = String.Format("AdditionalInformationForm={0}", AdditionalInformationForm)
         reply = Await Me.GetModelListAsync(Of ExamSessionApplicantModel)("ExamSessionApplicant/GetExamSessionApplicantModelListByAdditionalInformationForm", tempstring).ConfigureAwait(False)
         Return reply
     End Function
@@ -57,7 +57,7 @@ Partial Public Class ExamSessionApplicantProxy
         Dim reply As ServerModelListReplyContext(Of ExamSessionApplicantModel)
         Dim tempstring As String
 
-        tempstring = String.Format("PupilID={0}" & vbTab & vbTab, PupilID)
+        tempstring = String.Format("PupilID={0}", PupilID)
         reply = Await Me.GetModelListAsync(Of ExamSessionApplicantModel)("ExamSessionApplicant/GetExamSessionApplicantModelListByPupilID", tempstring).ConfigureAwait(False)
         Return reply
     End Function
@@ -66,7 +66,7 @@ Partial Public Class ExamSessionApplicantProxy
         Dim reply As ServerModelListReplyContext(Of ExamSessionApplicantModel)
         Dim tempstring As String
 
-        tempstring = String.Format("Remission={0}" & vbTab & vbTab, Remission)
+        tempstring = String.Format("Remission={0}", Remission)
         reply = Await Me.GetModelListAsync(Of ExamSessionApplicantModel)("ExamSessionApplicant/GetExamSessionApplicantModelListByRemission", tempstring).ConfigureAwait(False)
         Return reply
     End Function
