@@ -10,7 +10,7 @@ Partial Public Class ExamSessionApplicantProxy
     ''' <param name="Subject">The subject.</param>
     ''' <returns></returns>
     Public Async Function GetExamSessionApplicantModelListBySubjectAsync(Subject As Guid) As Task(Of ServerModelListReplyContext(Of ExamSessionApplicantModel))
-        Dim Parameters As String = $"Subject={Subject}" & vbTab & vbTab
+        Dim Parameters As String = $"Subject={Subject}"
         Return Await GetModelListAsync(Of ExamSessionApplicantModel)("ExamSessionApplicant/GetExamSessionApplicantModelListBySubject", Parameters).ConfigureAwait(False)
     End Function
     ''' <summary>
@@ -19,7 +19,7 @@ Partial Public Class ExamSessionApplicantProxy
     ''' <param name="Subsidy">The subsidy.</param>
     ''' <returns></returns>
     Public Async Function GetExamSessionApplicantModelListBySubsidyAsync(Subsidy As Guid) As Task(Of ServerModelListReplyContext(Of ExamSessionApplicantModel))
-        Dim Parameters As String = $"Subsidy={Subsidy}" & vbTab & vbTab
+        Dim Parameters As String = $"Subsidy={Subsidy}"
         Return Await GetModelListAsync(Of ExamSessionApplicantModel)("ExamSessionApplicant/GetExamSessionApplicantModelListBySubsidy", Parameters).ConfigureAwait(False)
     End Function
     ''' <summary>
@@ -28,7 +28,7 @@ Partial Public Class ExamSessionApplicantProxy
     ''' <param name="VATCode">The v a t code.</param>
     ''' <returns></returns>
     Public Async Function GetExamSessionApplicantModelListByVATCodeAsync(VATCode As Guid) As Task(Of ServerModelListReplyContext(Of ExamSessionApplicantModel))
-        Dim Parameters As String = $"VATCode={VATCode}" & vbTab & vbTab
+        Dim Parameters As String = $"VATCode={VATCode}"
         Return Await GetModelListAsync(Of ExamSessionApplicantModel)("ExamSessionApplicant/GetExamSessionApplicantModelListByVATCode", Parameters).ConfigureAwait(False)
     End Function
 
