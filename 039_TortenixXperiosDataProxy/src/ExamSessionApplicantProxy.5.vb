@@ -20,7 +20,7 @@ Partial Public Class ExamSessionApplicantProxy
     Public Async Function UpdateExamSessionApplicantToSyncAsync(ByVal RecordInSync As Boolean, ByVal ExamSessionApplicantModel As ExamSessionApplicantModel) As Task(Of ServerReplyContext)
         ' A single record is sent as a one-element list through the list update, so it takes the
         ' same path as a batch, with RecordInSync applied to it.
-        Return Await Me.UpdateExamSessionApplicantListToSyncAsync(RecordInSync, New List(Of ExamSessionApplicantModel) From {ExamSessionApplicantModel})
+        Return Await Me.UpdateExamSessionApplicantListToSyncAsync(RecordInSync, New List(Of ExamSessionApplicantModel) From {ExamSessionApplicantModel}).ConfigureAwait(False)
     End Function
 
 End Class
