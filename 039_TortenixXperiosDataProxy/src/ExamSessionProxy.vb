@@ -6,8 +6,7 @@ Imports Tortenix.Xperios.Models
 ''' <summary>
 ''' Proxy for exam sessions. Web API calls go through the base class under ExamSession routes.
 ''' Local SQLite reads and writes use tblExamSession, or tblExamSessionMaster when
-''' UseMasterDatabase is set; ExamSessionNextCodeAsync is the exception and always uses
-''' tblExamSession.
+''' UseMasterDatabase is set.
 ''' </summary>
 Public Class ExamSessionProxy
     Inherits TortenixBaseProxy
@@ -76,7 +75,12 @@ Public Class ExamSessionProxy
                 End If
                 Dim sqll As List(Of String) = Models.ExamSessionModel.GetCreateSQLite(UseMasterDatabase)
                 For Each s In sqll
-                    LocalDatabase.ExecuteLocalSQL(s, con.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(s, con.Connection)
+                    If Not CreateReply.Success Then
+                        reply.Success = False
+                        reply.ErrorContext = CreateReply.ErrorContext
+                        Return reply
+                    End If
                 Next
                 ' False tells the caller the table was just created and holds no rows.
                 reply.ReplyObject = False
@@ -150,32 +154,32 @@ Public Class ExamSessionProxy
     End Function
 
     Public Async Function GetExamSessionModelListByExamSessionAsync(ExamSession As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
-        Dim Parameters As String = String.Format("ExamSession={0}&ExamSessionDependantsMask={1}		", ExamSession, ExamSessionDependantsMask)
+        Dim Parameters As String = String.Format("ExamSession={0}&ExamSessionDependantsMask={1}", ExamSession, ExamSessionDependantsMask)
         Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByExamSession", Parameters).ConfigureAwait(False)
         Return ret
     End Function
     Public Async Function GetExamSessionModelListByLedgerCodeAsync(LedgerCode As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
-        Dim Parameters As String = String.Format("LedgerCode={0}&ExamSessionDependantsMask={1}		", LedgerCode, ExamSessionDependantsMask)
+        Dim Parameters As String = String.Format("LedgerCode={0}&ExamSessionDependantsMask={1}", LedgerCode, ExamSessionDependantsMask)
         Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByLedgerCode", Parameters).ConfigureAwait(False)
         Return ret
     End Function
     Public Async Function GetExamSessionModelListByAdditionalInformationFormAsync(AdditionalInformationForm As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
-        Dim Parameters As String = String.Format("AdditionalInformationForm={0}&ExamSessionDependantsMask={1}		", AdditionalInformationForm, ExamSessionDependantsMask)
+        Dim Parameters As String = String.Format("AdditionalInformationForm={0}&ExamSessionDependantsMask={1}", AdditionalInformationForm, ExamSessionDependantsMask)
         Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByAdditionalInformationForm", Parameters).ConfigureAwait(False)
         Return ret
     End Function
     Public Async Function GetExamSessionModelListByServiceTypeAsync(ServiceType As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
-        Dim Parameters As String = String.Format("ServiceType={0}&ExamSessionDependantsMask={1}		", ServiceType, ExamSessionDependantsMask)
+        Dim Parameters As String = String.Format("ServiceType={0}&ExamSessionDependantsMask={1}", ServiceType, ExamSessionDependantsMask)
         Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByServiceType", Parameters).ConfigureAwait(False)
         Return ret
     End Function
     Public Async Function GetExamSessionModelListByVATCodeAsync(VATCode As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
-        Dim Parameters As String = String.Format("VATCode={0}&ExamSessionDependantsMask={1}		", VATCode, ExamSessionDependantsMask)
+        Dim Parameters As String = String.Format("VATCode={0}&ExamSessionDependantsMask={1}", VATCode, ExamSessionDependantsMask)
         Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByVATCode", Parameters).ConfigureAwait(False)
         Return ret
     End Function
     Public Async Function GetExamSessionModelListByExamSessionCodeAsync(ExamSessionCode As String, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
-        Dim Parameters As String = String.Format("ExamSessionCode={0}&ExamSessionDependantsMask={1}", ExamSessionCode, ExamSessionDependantsMask)
+        Dim Parameters As String = String.Format("ExamSessionCode={0}&ExamSessionDependantsMask={1}", Uri.EscapeDataString(If(ExamSessionCode, "")), ExamSessionDependantsMask)
         Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByExamSessionCode", Parameters).ConfigureAwait(False)
         Return ret
     End Function
@@ -335,7 +339,7 @@ Public Class ExamSessionProxy
                                     updCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     updCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    updCmd.Parameters.AddWithValue("@LastSyncDateTime", om.LastSyncDateTime)
+                                    updCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", om.LastSyncDateTime))
                                 End If
                                 Await updCmd.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -385,7 +389,7 @@ Public Class ExamSessionProxy
                                     insCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    insCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    insCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     insCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", om.LastSyncDateTime))
                                 End If
                                 Await insCmd.ExecuteNonQueryAsync()
@@ -393,9 +397,9 @@ Public Class ExamSessionProxy
                                 reply.Success = False
                                 reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
                                 reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insCmd)
-                                ' Stops the batch at the first failed insert. The reply keeps
-                                ' the error, and the transaction still commits below.
-                                Exit For
+                                ' Stops the batch at the first failed insert. Returning skips
+                                ' Commit, so the whole batch is rolled back.
+                                Return reply
                             End Try
                         End If
                     Next
@@ -403,12 +407,10 @@ Public Class ExamSessionProxy
                     reply.Success = False
                     reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
                     reply.ErrorContext.AdditionalInformation = "Connection String : " & con.Connection.ConnectionString
+                    Return reply
                 End Try
-                ' Several paths reach this line: the end of the loop, a failed insert (Exit
-                ' For), or an exception caught just above. So rows written before a failed
-                ' insert stay committed. A failed existence check or update returns before
-                ' this line, and disposing the uncommitted transaction rolls back the whole
-                ' batch.
+                ' Only the end of the loop reaches this line. Every failure returns before it,
+                ' and disposing the uncommitted transaction rolls back the whole batch.
                 trans.Commit()
             End Using
             Return reply
@@ -687,8 +689,7 @@ Public Class ExamSessionProxy
     End Function
     ''' <summary>
     ''' Returns the number in ResultInformation. It is only read, not reserved, so two callers
-    ''' who ask before either saves a code get the same value. This always reads tblExamSession,
-    ''' whatever UseMasterDatabase says.
+    ''' who ask before either saves a code get the same value.
     ''' </summary>
     Public Async Function ExamSessionNextCodeAsync() As Task(Of ServerReplyContext)
         Dim reply As New ServerReplyContext
@@ -697,7 +698,7 @@ Public Class ExamSessionProxy
             ' returns the highest plus one. Codes 1000005-A and 1000012-B give 1000013. With
             ' no hyphenated code the ifnull floor gives 1000000 + 1 = 1000001. Codes without a
             ' hyphen are not counted.
-            Using sqlcmd As New SqliteCommand("select ifnull(max(Cast(substr(ExamSessionCode,1,instr(ExamSessionCode,'-')-1) as decimal)),1000000)+1 from tblExamSession where ExamSessionCode like '%-%'", con.Connection)
+            Using sqlcmd As New SqliteCommand("select ifnull(max(Cast(substr(ExamSessionCode,1,instr(ExamSessionCode,'-')-1) as decimal)),1000000)+1 from " & If(UseMasterDatabase, "tblExamSessionMaster", "tblExamSession") & " where ExamSessionCode like '%-%'", con.Connection)
                 Try
                     sqlcmd.CommandType = CommandType.Text
                     Dim ret As Integer
@@ -731,22 +732,22 @@ Public Class ExamSessionProxy
         Return ret
     End Function
     Public Async Function GetExamSessionModelListByAcademicYearAsync(AcademicYear As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
-        Dim Parameters As String = String.Format("AcademicYear={0}&ExamSessionDependantsMask={1}		", AcademicYear, ExamSessionDependantsMask)
+        Dim Parameters As String = String.Format("AcademicYear={0}&ExamSessionDependantsMask={1}", AcademicYear, ExamSessionDependantsMask)
         Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByAcademicYear", Parameters).ConfigureAwait(False)
         Return ret
     End Function
     Public Async Function GetExamSessionModelListByActivityLevelAsync(ActivityLevel As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
-        Dim Parameters As String = String.Format("ActivityLevel={0}&ExamSessionDependantsMask={1}		", ActivityLevel, ExamSessionDependantsMask)
+        Dim Parameters As String = String.Format("ActivityLevel={0}&ExamSessionDependantsMask={1}", ActivityLevel, ExamSessionDependantsMask)
         Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByActivityLevel", Parameters).ConfigureAwait(False)
         Return ret
     End Function
     Public Async Function GetExamSessionModelListByActivitySectionAsync(ActivitySection As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
-        Dim Parameters As String = String.Format("ActivitySection={0}&ExamSessionDependantsMask={1}		", ActivitySection, ExamSessionDependantsMask)
+        Dim Parameters As String = String.Format("ActivitySection={0}&ExamSessionDependantsMask={1}", ActivitySection, ExamSessionDependantsMask)
         Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByActivitySection", Parameters).ConfigureAwait(False)
         Return ret
     End Function
     Public Async Function GetExamSessionModelListByExamBoardAsync(ExamBoard As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
-        Dim Parameters As String = String.Format("ExamBoard={0}&ExamSessionDependantsMask={1}		", ExamBoard, ExamSessionDependantsMask)
+        Dim Parameters As String = String.Format("ExamBoard={0}&ExamSessionDependantsMask={1}", ExamBoard, ExamSessionDependantsMask)
         Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByExamBoard", Parameters).ConfigureAwait(False)
         Return ret
     End Function
