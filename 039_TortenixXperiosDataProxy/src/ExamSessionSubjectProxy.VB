@@ -49,7 +49,12 @@ Public Class ExamSessionSubjectProxy
 
 				Dim CreateList = ExamSessionSubjectModel.GetCreateSQLite(UseMasterDatabase)
 				For Each SQL In CreateList
-					LocalDatabase.ExecuteLocalSQL(SQL, DBC.Connection)
+					Dim CreateRC = LocalDatabase.ExecuteLocalSQL(SQL, DBC.Connection)
+					If CreateRC.Success = False Then
+						RC.Success = False
+						RC.ErrorContext = CreateRC.ErrorContext
+						Return RC
+					End If
 				Next
 				RC.ReplyObject = False
 			End If
@@ -126,7 +131,7 @@ Public Class ExamSessionSubjectProxy
 									sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 								Else
 									sqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-									sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", ExamSessionSubject.LastSyncDateTime)
+									sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ExamSessionSubject.LastSyncDateTime))
 								End If
 								Await sqlUpdate.ExecuteNonQueryAsync
 							Catch ex As Exception
@@ -146,7 +151,7 @@ Public Class ExamSessionSubjectProxy
 									sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 									sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 								Else
-									sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+									sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 									sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ExamSessionSubject.LastSyncDateTime))
 								End If
 								Await sqlInsert.ExecuteNonQueryAsync
@@ -154,7 +159,7 @@ Public Class ExamSessionSubjectProxy
 								RC.Success = False
 								RC.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
 								RC.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlInsert)
-								Exit For
+								Return RC
 							End Try
 						End If
 					Next
@@ -162,6 +167,7 @@ Public Class ExamSessionSubjectProxy
 					RC.Success = False
 					RC.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
 					RC.ErrorContext.AdditionalInformation = "Connection String : " & DBC.Connection.ConnectionString
+					Return RC
 				End Try
 
 				Transaction.Commit()
@@ -334,11 +340,11 @@ Public Class ExamSessionSubjectProxy
 	End Function
 
 	Public Async Function GetExamSessionSubjectModelListByExamSessionAsync(ByVal ExamSession As Guid) As Task(Of ServerModelListReplyContext(Of ExamSessionSubjectModel))
-		Dim Parameters = String.Format("ExamSession={0}" & vbTab & vbTab, ExamSession)
+		Dim Parameters = String.Format("ExamSession={0}", ExamSession)
 		Return Await GetModelListAsync(Of ExamSessionSubjectModel)("ExamSessionSubject/GetExamSessionSubjectModelListByExamSession", Parameters).ConfigureAwait(False)
 	End Function
 	Public Async Function GetExamSessionSubjectModelListBySubjectAsync(ByVal Subject As Guid) As Task(Of ServerModelListReplyContext(Of ExamSessionSubjectModel))
-		Dim Parameters = String.Format("Subject={0}" & vbTab & vbTab, Subject)
+		Dim Parameters = String.Format("Subject={0}", Subject)
 		Return Await GetModelListAsync(Of ExamSessionSubjectModel)("ExamSessionSubject/GetExamSessionSubjectModelListBySubject", Parameters).ConfigureAwait(False)
 	End Function
 
