@@ -61,9 +61,12 @@ Partial Public Class ExportProxy
                 'create the table
                 Dim lCreate As List(Of String) = ExportModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each sQ In lCreate
-                    ' The result of each create statement is not checked, so a failed create does
-                    ' not change the reply.
-                    LocalDatabase.ExecuteLocalSQL(sQ, DB.Connection)
+                    Dim crc As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sQ, DB.Connection)
+                    If Not crc.Success Then
+                        lrc.Success = False
+                        lrc.ErrorContext = crc.ErrorContext
+                        Return lrc
+                    End If
                 Next
                 ' False tells the caller that the table was recreated empty and needs to be filled
                 ' again.
@@ -220,7 +223,7 @@ Partial Public Class ExportProxy
                                     update.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     update.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    update.Parameters.AddWithValue("@LastSyncDateTime", ExportModel.LastSyncDateTime)
+                                    update.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ExportModel.LastSyncDateTime))
                                 End If
 
                                 Await update.ExecuteNonQueryAsync
@@ -255,7 +258,7 @@ Partial Public Class ExportProxy
                                     insert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    insert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    insert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     insert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ExportModel.LastSyncDateTime))
 
                                 End If
@@ -269,10 +272,9 @@ Partial Public Class ExportProxy
                                 ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 ReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insert)
 
-                                ' A failed insert stops the loop, but the commit below still runs,
-                                ' so rows written before it are kept and later models are not
-                                ' written.
-                                Exit For
+                                ' Returning here skips the commit, so disposing the transaction
+                                ' rolls back every row written earlier in this call.
+                                Return ReplyContext
 
                             End Try
 
@@ -285,9 +287,8 @@ Partial Public Class ExportProxy
                     ' An unexpected failure records the connection string in place of a command
                     ' dump.
                     ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
+                    Return ReplyContext
                 End Try
-                ' The commit runs even after the outer catch or a failed insert, so rows written
-                ' before the failure stay in the table.
                 tr.Commit()
             End Using
         End Using
@@ -511,7 +512,7 @@ Partial Public Class ExportProxy
         Return Await GetModelAsync(Of ExportModel)("Export", predicates).ConfigureAwait(False)
     End Function
     Public Async Function GetExportModelListByQueryIDAsync(QueryID As Guid) As Task(Of ServerModelListReplyContext(Of ExportModel))
-        Dim predicates As String = String.Format("QueryID={0}" & vbTab & vbTab, QueryID)
+        Dim predicates As String = String.Format("QueryID={0}", QueryID)
         Return Await GetModelListAsync(Of ExportModel)("Export/GetExportModelListByQueryID", predicates).ConfigureAwait(False)
     End Function
     Public Async Function UpdateExportModelAsync(ExportModel As ExportModel) As Task(Of ServerReplyContext)
