@@ -68,7 +68,12 @@ Public Class GenreProxy
             End If
             Dim sqlList As List(Of String) = GenreModel.GetCreateSQLite(Me.UseMasterDatabase)
             For Each sql As String In sqlList
-                LocalDatabase.ExecuteLocalSQL(sql, dbConn.Connection)
+                Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, dbConn.Connection)
+                If createReply.Success = False Then
+                    rvalue.Success = False
+                    rvalue.ErrorContext = createReply.ErrorContext
+                    Return rvalue
+                End If
             Next
             ' False here tells the caller the table was just created or rebuilt and is empty,
             ' not that validation failed; True means an up to date table was already present.
@@ -163,7 +168,7 @@ Public Class GenreProxy
                                     UpdateLocalRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     UpdateLocalRecord.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    UpdateLocalRecord.Parameters.AddWithValue("@LastSyncDateTime", switchModel.LastSyncDateTime)
+                                    UpdateLocalRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", switchModel.LastSyncDateTime))
                                 End If
                                 Await UpdateLocalRecord.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -183,7 +188,7 @@ Public Class GenreProxy
                                     InsertLocalRow.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     InsertLocalRow.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    InsertLocalRow.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    InsertLocalRow.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     InsertLocalRow.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", switchModel.LastSyncDateTime))
                                 End If
                                 Await InsertLocalRow.ExecuteNonQueryAsync()
@@ -199,6 +204,11 @@ Public Class GenreProxy
                     rvalue.Success = False
                     rvalue.ErrorContext = GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                     rvalue.ErrorContext.AdditionalInformation = "Connection String : " & dbConn.Connection.ConnectionString
+                    Return rvalue
+                Finally
+                    GetRowCheck.Dispose()
+                    UpdateLocalRecord.Dispose()
+                    InsertLocalRow.Dispose()
                 End Try
                 ' The early Returns inside the loop leave this Using without reaching Commit,
                 ' so disposing the transaction rolls back every row already written in this
@@ -277,6 +287,8 @@ Public Class GenreProxy
                         rvalue.Success = False
                         rvalue.ErrorContext = GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                         rvalue.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(DeleteLocalRow)
+                    Finally
+                        DeleteLocalRow.Dispose()
                     End Try
                     'This code block hard deletes the genre records from the local data table.
                 Else
@@ -288,6 +300,8 @@ Public Class GenreProxy
                     Catch ex As Exception
                         rvalue.Success = False
                         rvalue.ErrorContext = GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
+                    Finally
+                        DeleteLocalRow.Dispose()
                     End Try
                 End If
                 sqlTran.Commit()
