@@ -17,7 +17,7 @@ Partial Public Class GroupMemberProxy
 
         ' Fragments are joined with vbTab so keywords stay separated; each fragment must keep
         ' its own whitespace.
-        Dim SQL As String = "Select" & vbTab & "Count(*) " & vbTab & "from tblGroupMember " & vbTab & "where Status = 'R' " ' <-- First line MUST have a space at the end
+        Dim SQL As String = "Select" & vbTab & "Count(*) " & vbTab & "from tblGroupMember " & vbTab & "where Status = 'R' and tblGroupMember.RecordDeleted = 0 " ' <-- First line MUST have a space at the end
 
         Using con As New DatabaseConnection
             Using cmd As New SqliteCommand(SQL, con.Connection)
@@ -43,7 +43,7 @@ Partial Public Class GroupMemberProxy
 
         ' Uses the same Status = 'R' filter as the count query, so the count and this list
         ' cover the same rows.
-        Dim SQL As String = "Select" & vbTab & "tblGroupMember.GroupMemberID,        LeaveRequestDate, " & vbTab & vbTab & "FirstName,        LastName,        GroupDsc,        tblGroup.GroupID " & vbTab & "from tblGroupMember " & vbTab & "inner join tblGroup on tblGroupMember.GroupID = tblGroup.GroupID    inner join tblContact on tblGroupMember.PupilID = tblContact.ContactID " & vbTab & "where Status = 'R'"
+        Dim SQL As String = "Select" & vbTab & "tblGroupMember.GroupMemberID,        LeaveRequestDate, " & vbTab & vbTab & "FirstName,        LastName,        GroupDsc,        tblGroup.GroupID " & vbTab & "from tblGroupMember " & vbTab & "inner join tblGroup on tblGroupMember.GroupID = tblGroup.GroupID    inner join tblContact on tblGroupMember.PupilID = tblContact.ContactID " & vbTab & "where Status = 'R' and tblGroupMember.RecordDeleted = 0"
         Using con As New DatabaseConnection
             Using cmd As New SqliteCommand(SQL, con.Connection)
                 Try
