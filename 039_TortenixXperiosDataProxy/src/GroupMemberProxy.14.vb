@@ -6,8 +6,8 @@ Partial Public Class GroupMemberProxy
 
     Public Async Function GetGroupMemberModelListByProgressedFromAsync(ByVal ProgressedFrom As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
 
-        ' The Guid is written in its default hyphenated form, followed by two tab characters.
-        Dim parameter As String = $"ProgressedFrom={ProgressedFrom}{vbTab}{vbTab}"
+        ' The Guid is written in its default hyphenated form.
+        Dim parameter As String = $"ProgressedFrom={ProgressedFrom}"
         Dim routeName As String = "GroupMember/GetGroupMemberModelListByProgressedFrom"
 
         ' ConfigureAwait(False) resumes without the caller's synchronization context.
