@@ -14,10 +14,9 @@ Partial Public Class GroupMemberProxy
     ) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
 
         ' The text before "=" must match the parameter name the server route expects. The Guid is
-        ' written in its default 36-character hyphenated form, and the two trailing tab characters
-        ' are sent exactly as every sibling method sends them.
+        ' written in its default 36-character hyphenated form, as every sibling method sends it.
         Dim wStrParameters As System.String =
-            String.Format("AcademicYear={0}" & vbTab & vbTab, AcademicYear)
+            String.Format("AcademicYear={0}", AcademicYear)
         ' ConfigureAwait(False) lets the rest of the method run on any thread pool thread, so
         ' nothing added after this await may touch UI state.
         Dim wResult =
@@ -30,7 +29,7 @@ Partial Public Class GroupMemberProxy
     ) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
 
         Dim wStrParameters As System.String =
-            String.Format("ActivityRate={0}" & vbTab & vbTab, ActivityRate)
+            String.Format("ActivityRate={0}", ActivityRate)
         Dim wResult =
             Await GetModelListAsync(Of GroupMemberModel)("GroupMember/GetGroupMemberModelListByActivityRate", wStrParameters).ConfigureAwait(False)
         Return wResult
@@ -41,7 +40,7 @@ Partial Public Class GroupMemberProxy
     ) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
 
         Dim wStrParameters As System.String =
-            String.Format("AuditionApplicant={0}" & vbTab & vbTab, AuditionApplicant)
+            String.Format("AuditionApplicant={0}", AuditionApplicant)
         Dim wResult =
             Await GetModelListAsync(Of GroupMemberModel)("GroupMember/GetGroupMemberModelListByAuditionApplicant", wStrParameters).ConfigureAwait(False)
         Return wResult
@@ -55,7 +54,7 @@ Partial Public Class GroupMemberProxy
     ) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
 
         Dim wStrParameters As System.String =
-            String.Format("InviteAuditionApplicant={0}" & vbTab & vbTab, InviteAuditionApplicant)
+            String.Format("InviteAuditionApplicant={0}", InviteAuditionApplicant)
         Dim wResult =
             Await GetModelListAsync(Of GroupMemberModel)("GroupMember/GetGroupMemberModelListByInviteAuditionApplicant", wStrParameters).ConfigureAwait(False)
         Return wResult
@@ -66,7 +65,7 @@ Partial Public Class GroupMemberProxy
     ) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
 
         Dim wStrParameters As System.String =
-            String.Format("Booker={0}" & vbTab & vbTab, Booker)
+            String.Format("Booker={0}", Booker)
         Dim wResult =
             Await GetModelListAsync(Of GroupMemberModel)("GroupMember/GetGroupMemberModelListByBooker", wStrParameters).ConfigureAwait(False)
         Return wResult
@@ -80,7 +79,7 @@ Partial Public Class GroupMemberProxy
     ) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
 
         Dim wStrParameters As System.String =
-            String.Format("Bursary1={0}" & vbTab & vbTab, Bursary1)
+            String.Format("Bursary1={0}", Bursary1)
         Dim wResult =
             Await GetModelListAsync(Of GroupMemberModel)("GroupMember/GetGroupMemberModelListByBursary1", wStrParameters).ConfigureAwait(False)
         Return wResult
@@ -91,7 +90,7 @@ Partial Public Class GroupMemberProxy
     ) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
 
         Dim wStrParameters As System.String =
-            String.Format("Bursary2={0}" & vbTab & vbTab, Bursary2)
+            String.Format("Bursary2={0}", Bursary2)
         Dim wResult =
             Await GetModelListAsync(Of GroupMemberModel)("GroupMember/GetGroupMemberModelListByBursary2", wStrParameters).ConfigureAwait(False)
         Return wResult
