@@ -10,9 +10,8 @@ Partial Public Class GroupMemberProxy : Inherits TortenixBaseProxy
     Public Async Function GetGroupMemberModelListByTerm5InvoiceLineIDAsync(Term5InvoiceLineID As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
         Dim RequestUri = "GroupMember/GetGroupMemberModelListByTerm5InvoiceLineID"
         ' A Guid interpolates in its default hyphenated form, for example
-        ' "GroupID=1b4e28ba-2fa1-11d2-883f-0000f8b9d9a0" followed by two tab characters. Every
-        ' method ends Extra with that same pair of tabs, so a new filter method should keep it.
-        Dim Extra As String = $"Term5InvoiceLineID={Term5InvoiceLineID}{vbTab}{vbTab}"
+        ' "GroupID=1b4e28ba-2fa1-11d2-883f-0000f8b9d9a0".
+        Dim Extra As String = $"Term5InvoiceLineID={Term5InvoiceLineID}"
         ' ConfigureAwait(False) lets the code after the await resume without the caller's
         ' synchronization context. That is acceptable here because the only remaining step is
         ' returning the reply.
@@ -22,42 +21,42 @@ Partial Public Class GroupMemberProxy : Inherits TortenixBaseProxy
 
     Public Async Function GetGroupMemberModelListByTerm6InvoiceLineIDAsync(Term6InvoiceLineID As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
         Dim RequestUri = "GroupMember/GetGroupMemberModelListByTerm6InvoiceLineID"
-        Dim Extra As String = $"Term6InvoiceLineID={Term6InvoiceLineID}{vbTab}{vbTab}"
+        Dim Extra As String = $"Term6InvoiceLineID={Term6InvoiceLineID}"
         Dim Reply = Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
         Return Reply
     End Function
 
     Public Async Function GetGroupMemberModelListByGroupIDAsync(GroupID As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
         Dim RequestUri = "GroupMember/GetGroupMemberModelListByGroupID"
-        Dim Extra As String = $"GroupID={GroupID}{vbTab}{vbTab}"
+        Dim Extra As String = $"GroupID={GroupID}"
         Dim Reply = Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
         Return Reply
     End Function
 
     Public Async Function GetGroupMemberModelListByInterestSourceAsync(InterestSource As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
         Dim RequestUri = "GroupMember/GetGroupMemberModelListByInterestSource"
-        Dim Extra As String = $"InterestSource={InterestSource}{vbTab}{vbTab}"
+        Dim Extra As String = $"InterestSource={InterestSource}"
         Dim Reply = Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
         Return Reply
     End Function
 
     Public Async Function GetGroupMemberModelListByLeaveReasonAsync(LeaveReason As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
         Dim RequestUri = "GroupMember/GetGroupMemberModelListByLeaveReason"
-        Dim Extra As String = $"LeaveReason={LeaveReason}{vbTab}{vbTab}"
+        Dim Extra As String = $"LeaveReason={LeaveReason}"
         Dim Reply = Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
         Return Reply
     End Function
 
     Public Async Function GetGroupMemberModelListByAdditionalInformationFormAsync(AdditionalInformationForm As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
         Dim RequestUri = "GroupMember/GetGroupMemberModelListByAdditionalInformationForm"
-        Dim Extra As String = $"AdditionalInformationForm={AdditionalInformationForm}{vbTab}{vbTab}"
+        Dim Extra As String = $"AdditionalInformationForm={AdditionalInformationForm}"
         Dim Reply = Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
         Return Reply
     End Function
 
     Public Async Function GetGroupMemberModelListByPupilIDAsync(PupilID As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
         Dim RequestUri = "GroupMember/GetGroupMemberModelListByPupilID"
-        Dim Extra As String = $"PupilID={PupilID}{vbTab}{vbTab}"
+        Dim Extra As String = $"PupilID={PupilID}"
         Dim Reply = Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
         Return Reply
     End Function
