@@ -31,7 +31,7 @@ Partial Public Class GroupMemberProxy
     ''' </summary>
     Public Async Function GetGroupMemberModelListByRemissionAsync(Remission As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
 
-        Dim Params = $"Remission={Remission}		"
+        Dim Params = $"Remission={Remission}"
         Dim Result = Await Me.GetModelListAsync(Of GroupMemberModel)("GroupMember/GetGroupMemberModelListByRemission", Params).ConfigureAwait(False)
 
         Return Result
@@ -40,7 +40,7 @@ Partial Public Class GroupMemberProxy
 
     Public Async Function GetGroupMemberModelListBySubjectAsync(Subject As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
 
-        Dim Params = $"Subject={Subject}		"
+        Dim Params = $"Subject={Subject}"
         Dim Result = Await Me.GetModelListAsync(Of GroupMemberModel)("GroupMember/GetGroupMemberModelListBySubject", Params).ConfigureAwait(False)
 
         Return Result
@@ -49,7 +49,7 @@ Partial Public Class GroupMemberProxy
 
     Public Async Function GetGroupMemberModelListBySubsidyAsync(Subsidy As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
 
-        Dim Params = $"Subsidy={Subsidy}		"
+        Dim Params = $"Subsidy={Subsidy}"
         Dim Result = Await Me.GetModelListAsync(Of GroupMemberModel)("GroupMember/GetGroupMemberModelListBySubsidy", Params).ConfigureAwait(False)
 
         Return Result
@@ -58,7 +58,7 @@ Partial Public Class GroupMemberProxy
 
     Public Async Function GetGroupMemberModelListByVATCodeAsync(VATCode As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
 
-        Dim Params = $"VATCode={VATCode}		"
+        Dim Params = $"VATCode={VATCode}"
         Dim Result = Await Me.GetModelListAsync(Of GroupMemberModel)("GroupMember/GetGroupMemberModelListByVATCode", Params).ConfigureAwait(False)
 
         Return Result
@@ -69,7 +69,7 @@ Partial Public Class GroupMemberProxy
 
     Public Async Function GetGroupMemberModelListByStatusAsync(Status As String) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
 
-        Dim Params = $"Status={Status}"
+        Dim Params = $"Status={Uri.EscapeDataString(If(Status, ""))}"
         Dim Result = Await Me.GetModelListAsync(Of GroupMemberModel)("GroupMember/GetGroupMemberModelListByStatus", Params).ConfigureAwait(False)
 
         Return Result
