@@ -48,6 +48,6 @@ Partial Public Class GroupMemberProxy
 
     Public Async Function UpdateGroupMemberToSyncAsync(RecordInSync As Boolean, GroupMemberModel As GroupMemberModel) As Task(Of ServerReplyContext)
         ' The single model goes through the list path as a one-item list.
-        Return Await UpdateGroupMemberListToSyncAsync(RecordInSync, New List(Of GroupMemberModel) From {GroupMemberModel})
+        Return Await UpdateGroupMemberListToSyncAsync(RecordInSync, New List(Of GroupMemberModel) From {GroupMemberModel}).ConfigureAwait(False)
     End Function
 End Class
