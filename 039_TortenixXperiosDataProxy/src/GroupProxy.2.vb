@@ -9,9 +9,8 @@ Partial Public Class GroupProxy
     ''' </summary>
     Public Async Function GetGroupModelListByGenreAsync(Genre As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
         ' The Guid is inserted in its standard hyphenated 36-character form, so no escaping is
-        ' needed. The two trailing tab characters are passed on to GetModelListAsync as part of
-        ' the string. All seven methods append them the same way, so change them together.
-        Dim l_Parameters = $"Genre={Genre}&GroupDependantsMask={GroupDependantsMask}" & vbTab & vbTab
+        ' needed.
+        Dim l_Parameters = $"Genre={Genre}&GroupDependantsMask={GroupDependantsMask}"
 
         ' ConfigureAwait(False) lets the continuation run without the caller's synchronization
         ' context, so a caller blocking on the task from a UI thread does not deadlock on this
@@ -20,32 +19,32 @@ Partial Public Class GroupProxy
         Return l_Context
     End Function
     Public Async Function GetGroupModelListByLedgerCodeAsync(LedgerCode As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
-        Dim l_Parameters = $"LedgerCode={LedgerCode}&GroupDependantsMask={GroupDependantsMask}" & vbTab & vbTab
+        Dim l_Parameters = $"LedgerCode={LedgerCode}&GroupDependantsMask={GroupDependantsMask}"
 
         Dim l_Context = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByLedgerCode", l_Parameters).ConfigureAwait(False)
         Return l_Context
     End Function
 
     Public Async Function GetGroupModelListByAdditionalInformationFormAsync(AdditionalInformationForm As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
-        Dim l_Parameters = $"AdditionalInformationForm={AdditionalInformationForm}&GroupDependantsMask={GroupDependantsMask}" & vbTab & vbTab
+        Dim l_Parameters = $"AdditionalInformationForm={AdditionalInformationForm}&GroupDependantsMask={GroupDependantsMask}"
 
         Dim l_Context = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByAdditionalInformationForm", l_Parameters).ConfigureAwait(False)
         Return l_Context
     End Function
     Public Async Function GetGroupModelListByReportDisciplineAsync(ReportDiscipline As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
-        Dim l_Parameters = $"ReportDiscipline={ReportDiscipline}&GroupDependantsMask={GroupDependantsMask}" & vbTab & vbTab
+        Dim l_Parameters = $"ReportDiscipline={ReportDiscipline}&GroupDependantsMask={GroupDependantsMask}"
 
         Dim l_Context = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByReportDiscipline", l_Parameters).ConfigureAwait(False)
         Return l_Context
     End Function
     Public Async Function GetGroupModelListByServiceTypeAsync(ServiceType As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
-        Dim l_Parameters = $"ServiceType={ServiceType}&GroupDependantsMask={GroupDependantsMask}" & vbTab & vbTab
+        Dim l_Parameters = $"ServiceType={ServiceType}&GroupDependantsMask={GroupDependantsMask}"
 
         Dim l_Context = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByServiceType", l_Parameters).ConfigureAwait(False)
         Return l_Context
     End Function
     Public Async Function GetGroupModelListByTeacherIDAsync(TeacherID As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
-        Dim l_Parameters = $"TeacherID={TeacherID}&GroupDependantsMask={GroupDependantsMask}" & vbTab & vbTab
+        Dim l_Parameters = $"TeacherID={TeacherID}&GroupDependantsMask={GroupDependantsMask}"
 
         Dim l_Context = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByTeacherID", l_Parameters).ConfigureAwait(False)
         Return l_Context
@@ -56,7 +55,7 @@ Partial Public Class GroupProxy
     ''' route.
     ''' </summary>
     Public Async Function GetGroupModelListByVATCodeAsync(VATCode As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
-        Dim l_Parameters = $"VATCode={VATCode}&GroupDependantsMask={GroupDependantsMask}" & vbTab & vbTab
+        Dim l_Parameters = $"VATCode={VATCode}&GroupDependantsMask={GroupDependantsMask}"
 
         Dim l_Context = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByVATCode", l_Parameters).ConfigureAwait(False)
         Return l_Context
