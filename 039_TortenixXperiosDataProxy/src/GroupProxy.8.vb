@@ -37,13 +37,13 @@ Partial Public Class GroupProxy
 #Region "GROUP Proxy Methods"
 
     Public Async Function GetGroupModelListByActivityLevelAsync(ByVal ActivityLevel As Guid, ByVal GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
-        Dim inputString As String = String.Format("ActivityLevel={0}&GroupDependantsMask={1}" & vbTab & vbTab, ActivityLevel, GroupDependantsMask)
+        Dim inputString As String = String.Format("ActivityLevel={0}&GroupDependantsMask={1}", ActivityLevel, GroupDependantsMask)
 
         Return Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByActivityLevel", inputString).ConfigureAwait(False)
     End Function
 
     Public Async Function GetGroupModelListByActivityRateAsync(ByVal ActivityRate As Guid, ByVal GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
-        Dim inputString As String = String.Format("ActivityRate={0}&GroupDependantsMask={1}" & vbTab & vbTab, ActivityRate, GroupDependantsMask)
+        Dim inputString As String = String.Format("ActivityRate={0}&GroupDependantsMask={1}", ActivityRate, GroupDependantsMask)
 
         Return Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByActivityRate", inputString).ConfigureAwait(False)
     End Function
