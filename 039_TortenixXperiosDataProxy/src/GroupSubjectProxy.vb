@@ -72,7 +72,12 @@ Public Class GroupSubjectProxy
                 ' match the table name chosen above.
                 create = GroupSubjectModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each sql As String In create
-                    LocalDatabase.ExecuteLocalSQL(sql, dbConnection.Connection)
+                    Dim cr As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, dbConnection.Connection)
+                    If Not cr.Success Then
+                        output.Success = False
+                        output.ErrorContext = cr.ErrorContext
+                        Return output
+                    End If
                 Next
                 output.ReplyObject = False
             End If
@@ -168,7 +173,7 @@ Public Class GroupSubjectProxy
                                                 ucmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             Else
                                                 ucmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                                ucmd.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                                ucmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                             End If
 
                                             Await ucmd.ExecuteNonQueryAsync
@@ -189,10 +194,7 @@ Public Class GroupSubjectProxy
                                                 icmd.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
                                                 icmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             Else
-                                                ' On insert, ModifiedDateTime is passed as a
-                                                ' DateTime rather than the formatted string used in
-                                                ' the update branch.
-                                                icmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                                icmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                                 icmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                             End If
 
@@ -201,10 +203,7 @@ Public Class GroupSubjectProxy
                                             output.Success = False
                                             output.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             output.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(icmd)
-                                            ' An insert failure leaves the loop instead of
-                                            ' returning. The Commit below still runs, keeping rows
-                                            ' already written while output reports the failure.
-                                            Exit For
+                                            Return output
                                         End Try
                                     End If
                                 Next
@@ -215,9 +214,8 @@ Public Class GroupSubjectProxy
                     output.Success = False
                     output.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     output.ErrorContext.AdditionalInformation = "Connection String : " & dbConnection.Connection.ConnectionString
+                    Return output
                 End Try
-                ' Reached after an insert failure or an outer exception as well, so Success must
-                ' be checked rather than assuming nothing was written.
                 trn.Commit()
             End Using
         End Using
@@ -406,12 +404,12 @@ Public Class GroupSubjectProxy
     End Function
 
     Public Async Function GetGroupSubjectModelListByGroupIDAsync(ByVal GroupID As Guid) As Task(Of ServerModelListReplyContext(Of GroupSubjectModel))
-        Dim qs As String = String.Format("GroupID={0}" & vbTab & vbTab, GroupID)
+        Dim qs As String = String.Format("GroupID={0}", GroupID)
         Return Await Me.GetModelListAsync(Of GroupSubjectModel)("GroupSubject/GetGroupSubjectModelListByGroupID", qs).ConfigureAwait(False)
     End Function
 
     Public Async Function GetGroupSubjectModelListBySubjectAsync(ByVal Subject As Guid) As Task(Of ServerModelListReplyContext(Of GroupSubjectModel))
-        Dim qs As String = String.Format("Subject={0}" & vbTab & vbTab, Subject)
+        Dim qs As String = String.Format("Subject={0}", Subject)
         Return Await Me.GetModelListAsync(Of GroupSubjectModel)("GroupSubject/GetGroupSubjectModelListBySubject", qs).ConfigureAwait(False)
     End Function
 
