@@ -132,9 +132,8 @@ Partial Public Class HireProxy
 
 	Public Async Function SelectWithdrawalRequestsCountAsync() As Task(Of ServerObjectReplyContext(Of Integer))
 		Dim ctx As New ServerObjectReplyContext(Of Integer)
-		' This count has no RecordDeleted filter and always reads tblHire, even when
-		' UseMasterDatabase is set.
-		Dim SqlCmd As String = "Select	Count(*) 	from tblHire 	where Status = 'R'"
+		' This count always reads tblHire, even when UseMasterDatabase is set.
+		Dim SqlCmd As String = "Select	Count(*) 	from tblHire 	where Status = 'R' and tblHire.RecordDeleted = 0"
 
 		Using db As New DatabaseConnection
 			Using cmd As New SqliteCommand(SqlCmd, db.Connection)
