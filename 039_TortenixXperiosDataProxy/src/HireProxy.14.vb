@@ -17,13 +17,13 @@ Partial Public Class HireProxy
         ' Only requests in status 'R' are listed. The left join keeps hires without a resource
         ' group, and ifnull turns their description into '' rather than DBNull. The inner join
         ' drops hires whose PupilID has no tblContact row.
-        lvCommandText = "Select" & vbTab & "tblHire.HireID,        LeaveRequestDate, " & vbTab & vbTab & "FirstName,        LastName,        ifnull(ResourceGroupDsc,'') ResourceGroupDsc,        tblHire.PupilID " & vbTab & "from tblHire " & vbTab & "left join tblResourceGroup on tblResourceGroup.ResourceGroup = tblHire.ResourceGroup    inner join tblContact on tblHire.PupilID = tblContact.ContactID " & vbTab & "where Status = 'R'"
+        lvCommandText = "Select" & vbTab & "tblHire.HireID,        LeaveRequestDate, " & vbTab & vbTab & "FirstName,        LastName,        ifnull(ResourceGroupDsc,'') ResourceGroupDsc,        tblHire.PupilID " & vbTab & "from tblHire " & vbTab & "left join tblResourceGroup on tblResourceGroup.ResourceGroup = tblHire.ResourceGroup    inner join tblContact on tblHire.PupilID = tblContact.ContactID " & vbTab & "where Status = 'R' and tblHire.RecordDeleted = 0"
 
         Using lvDBConn As New DatabaseConnection
             Using lvCommand As New SqliteCommand(lvCommandText, lvDBConn.Connection)
                 Try
                     lvCommand.CommandType = CommandType.Text
-                    Dim lvTimeTableReader As SqliteDataReader = Await lvCommand.ExecuteReaderAsync
+                    Dim lvTimeTableReader As SqliteDataReader = Await lvCommand.ExecuteReaderAsync().ConfigureAwait(False)
                     Using lvTimeTableReader
                         Do While lvTimeTableReader.Read
                             ' HireID and PupilID are read as text and parsed. A malformed value
