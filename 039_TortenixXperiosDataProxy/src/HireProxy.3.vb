@@ -8,10 +8,9 @@ Partial Public Class HireProxy
 
 
     Public Async Function GetHireModelListByTerm2InvoiceLineIDAsync(Term2InvoiceLineID As Guid) As Task(Of ServerModelListReplyContext(Of HireModel))
-        ' String.Format writes the Guid in its default hyphenated 36-character form and then
-        ' appends two tab characters. Every lookup in this region builds its text the same way, so
-        ' keep new ones alike.
-        Dim url As String = String.Format("Term2InvoiceLineID={0}" & vbTab & vbTab, Term2InvoiceLineID)
+        ' String.Format writes the Guid in its default hyphenated 36-character form. Every lookup
+        ' in this region builds its text the same way, so keep new ones alike.
+        Dim url As String = String.Format("Term2InvoiceLineID={0}", Term2InvoiceLineID)
 
         ' ConfigureAwait(False) means the rest of this method does not resume on the caller's
         ' captured context.
@@ -19,7 +18,7 @@ Partial Public Class HireProxy
     End Function
 
     Public Async Function GetHireModelListByTerm3InvoiceLineIDAsync(Term3InvoiceLineID As Guid) As Task(Of ServerModelListReplyContext(Of HireModel))
-        Dim url As String = String.Format("Term3InvoiceLineID={0}" & vbTab & vbTab, Term3InvoiceLineID)
+        Dim url As String = String.Format("Term3InvoiceLineID={0}", Term3InvoiceLineID)
 
         Return Await Me.GetModelListAsync(Of HireModel)("Hire/GetHireModelListByTerm3InvoiceLineID", url).ConfigureAwait(False)
     End Function
@@ -36,25 +35,25 @@ Partial Public Class HireProxy
     End Function
 
     Public Async Function GetHireModelListByTerm4InvoiceLineIDAsync(Term4InvoiceLineID As Guid) As Task(Of ServerModelListReplyContext(Of HireModel))
-        Dim url As String = String.Format("Term4InvoiceLineID={0}" & vbTab & vbTab, Term4InvoiceLineID)
+        Dim url As String = String.Format("Term4InvoiceLineID={0}", Term4InvoiceLineID)
 
         Return Await Me.GetModelListAsync(Of HireModel)("Hire/GetHireModelListByTerm4InvoiceLineID", url).ConfigureAwait(False)
     End Function
 
     Public Async Function GetHireModelListByTerm5InvoiceLineIDAsync(Term5InvoiceLineID As Guid) As Task(Of ServerModelListReplyContext(Of HireModel))
-        Dim url As String = String.Format("Term5InvoiceLineID={0}" & vbTab & vbTab, Term5InvoiceLineID)
+        Dim url As String = String.Format("Term5InvoiceLineID={0}", Term5InvoiceLineID)
 
         Return Await Me.GetModelListAsync(Of HireModel)("Hire/GetHireModelListByTerm5InvoiceLineID", url).ConfigureAwait(False)
     End Function
 
     Public Async Function GetHireModelListByTerm6InvoiceLineIDAsync(Term6InvoiceLineID As Guid) As Task(Of ServerModelListReplyContext(Of HireModel))
-        Dim url As String = String.Format("Term6InvoiceLineID={0}" & vbTab & vbTab, Term6InvoiceLineID)
+        Dim url As String = String.Format("Term6InvoiceLineID={0}", Term6InvoiceLineID)
 
         Return Await Me.GetModelListAsync(Of HireModel)("Hire/GetHireModelListByTerm6InvoiceLineID", url).ConfigureAwait(False)
     End Function
 
     Public Async Function GetHireModelListByProgressedFromAsync(ProgressedFrom As Guid) As Task(Of ServerModelListReplyContext(Of HireModel))
-        Dim url As String = String.Format("ProgressedFrom={0}" & vbTab & vbTab, ProgressedFrom)
+        Dim url As String = String.Format("ProgressedFrom={0}", ProgressedFrom)
 
         Return Await Me.GetModelListAsync(Of HireModel)("Hire/GetHireModelListByProgressedFrom", url).ConfigureAwait(False)
     End Function
