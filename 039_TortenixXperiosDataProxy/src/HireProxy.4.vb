@@ -17,11 +17,11 @@ Partial Public Class HireProxy
 	Public Async Function GetHireModelListByLeaveReasonAsync(LeaveReason As Guid) As Task(Of ServerModelListReplyContext(Of HireModel))
 
 		'Checked
-		Dim JSONString As String = $"LeaveReason={LeaveReason}{vbTab}{vbTab}"
+		Dim JSONString As String = $"LeaveReason={LeaveReason}"
 
 		' The parameter string is not JSON despite its name. It is Name=value, with the Guid in
-		' its default hyphenated form, then two tab characters. For example, LeaveReason= (12
-		' characters) plus 36 plus 2 gives 50 characters.
+		' its default hyphenated form. For example, LeaveReason= (12 characters) plus 36 gives
+		' 48 characters.
 		Return Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByLeaveReason", JSONString).ConfigureAwait(False)
 
 	End Function
@@ -32,7 +32,7 @@ Partial Public Class HireProxy
 	Public Async Function GetHireModelListByAdditionalInformationFormAsync(AdditionalInformationForm As Guid) As Task(Of ServerModelListReplyContext(Of HireModel))
 
 		'Checked
-		Dim JSONString As String = $"AdditionalInformationForm={AdditionalInformationForm}{vbTab}{vbTab}"
+		Dim JSONString As String = $"AdditionalInformationForm={AdditionalInformationForm}"
 
 		' Because of ConfigureAwait(False), any code added after this await may run off the
 		' caller's synchronization context, so it must not touch UI state.
@@ -46,10 +46,10 @@ Partial Public Class HireProxy
 	Public Async Function GetHireModelListByPupilIDAsync(PupilID As Guid) As Task(Of ServerModelListReplyContext(Of HireModel))
 
 		'Checked
-		Dim JSONString As String = $"PupilID={PupilID}{vbTab}{vbTab}"
+		Dim JSONString As String = $"PupilID={PupilID}"
 
-		' The key and the path both use PupilID. The other filters build the same Name=value plus
-		' two tabs shape.
+		' The key and the path both use PupilID. The other filters build the same Name=value
+		' shape.
 		Return Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByPupilID", JSONString).ConfigureAwait(False)
 
 	End Function
@@ -60,7 +60,7 @@ Partial Public Class HireProxy
 	Public Async Function GetHireModelListByRemissionAsync(Remission As Guid) As Task(Of ServerModelListReplyContext(Of HireModel))
 
 		'Checked
-		Dim JSONString As String = $"Remission={Remission}{vbTab}{vbTab}"
+		Dim JSONString As String = $"Remission={Remission}"
 
 		Return Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByRemission", JSONString).ConfigureAwait(False)
 
@@ -72,7 +72,7 @@ Partial Public Class HireProxy
 	Public Async Function GetHireModelListByResourceGroupAsync(ResourceGroup As Guid) As Task(Of ServerModelListReplyContext(Of HireModel))
 
 		'Checked
-		Dim JSONString As String = $"ResourceGroup={ResourceGroup}{vbTab}{vbTab}"
+		Dim JSONString As String = $"ResourceGroup={ResourceGroup}"
 
 		Return Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByResourceGroup", JSONString).ConfigureAwait(False)
 
@@ -84,7 +84,7 @@ Partial Public Class HireProxy
 	Public Async Function GetHireModelListByResourceTypeAsync(ResourceType As Guid) As Task(Of ServerModelListReplyContext(Of HireModel))
 
 		'Checked
-		Dim JSONString As String = $"ResourceType={ResourceType}{vbTab}{vbTab}"
+		Dim JSONString As String = $"ResourceType={ResourceType}"
 
 		Return Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByResourceType", JSONString).ConfigureAwait(False)
 
