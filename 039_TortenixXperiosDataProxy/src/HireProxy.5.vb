@@ -10,9 +10,8 @@ Partial Public Class HireProxy
         ) As Task(Of ServerModelListReplyContext(Of HireModel))
 
         ' A Guid interpolates in its hyphenated 36-character form, giving "ServiceType="
-        ' followed by that form and then two tab characters. The other Guid filters have the
-        ' same shape.
-        Dim ExtraQuery As String = $"ServiceType={ServiceType}{vbTab}{vbTab}"
+        ' followed by that form. The other Guid filters have the same shape.
+        Dim ExtraQuery As String = $"ServiceType={ServiceType}"
 
         Dim Reply As ServerModelListReplyContext(Of HireModel) _
             = Await Me.GetModelListAsync(Of HireModel) _
@@ -29,7 +28,7 @@ Partial Public Class HireProxy
             Subsidy As System.Guid _
         ) As Task(Of ServerModelListReplyContext(Of HireModel))
 
-        Dim ExtraQuery As String = $"Subsidy={Subsidy}{vbTab}{vbTab}"
+        Dim ExtraQuery As String = $"Subsidy={Subsidy}"
 
         Dim Reply As ServerModelListReplyContext(Of HireModel) _
             = Await Me.GetModelListAsync(Of HireModel) _
@@ -46,7 +45,7 @@ Partial Public Class HireProxy
             VATCode As System.Guid _
         ) As Task(Of ServerModelListReplyContext(Of HireModel))
 
-        Dim ExtraQuery As String = $"VATCode={VATCode}{vbTab}{vbTab}"
+        Dim ExtraQuery As String = $"VATCode={VATCode}"
 
         Dim Reply As ServerModelListReplyContext(Of HireModel) _
             = Await Me.GetModelListAsync(Of HireModel) _
@@ -63,7 +62,7 @@ Partial Public Class HireProxy
             TransferedFrom As System.Guid _
         ) As Task(Of ServerModelListReplyContext(Of HireModel))
 
-        Dim ExtraQuery As String = $"TransferedFrom={TransferedFrom}{vbTab}{vbTab}"
+        Dim ExtraQuery As String = $"TransferedFrom={TransferedFrom}"
 
         Dim Reply As ServerModelListReplyContext(Of HireModel) _
             = Await Me.GetModelListAsync(Of HireModel) _
@@ -80,9 +79,8 @@ Partial Public Class HireProxy
             Status As String _
         ) As Task(Of ServerModelListReplyContext(Of HireModel))
 
-        ' Unlike the Guid filters, Status is appended exactly as passed, with no trailing
-        ' tabs.
-        Dim ExtraQuery As String = $"Status={Status}"
+        ' Unlike the Guid filters, Status is text, so it is escaped for the query string.
+        Dim ExtraQuery As String = $"Status={Uri.EscapeDataString(If(Status, ""))}"
 
         Dim Reply As ServerModelListReplyContext(Of HireModel) _
             = Await Me.GetModelListAsync(Of HireModel) _
