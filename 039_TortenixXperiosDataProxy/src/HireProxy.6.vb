@@ -28,7 +28,7 @@ Partial Public Class HireProxy
     Public Async Function UpdateHireToSyncAsync(RecordInSync As Boolean, HireModel As HireModel) As Task(Of ServerReplyContext)
         ' Wraps the single record in a one-item list so it goes through the same list update
         ' as batch updates.
-        Dim Result As ServerReplyContext = Await Me.UpdateHireListToSyncAsync(RecordInSync, New List(Of HireModel) From {HireModel})
+        Dim Result As ServerReplyContext = Await Me.UpdateHireListToSyncAsync(RecordInSync, New List(Of HireModel) From {HireModel}).ConfigureAwait(False)
         Return Result
     End Function
 
