@@ -100,6 +100,11 @@ Partial Public Class HireProxy
                 ' statement that refers to it.
                 For Each qsql As String In SQL
                     Dim SC As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(qsql, DBConn.Connection)
+                    If SC.Success = False Then
+                        SROC.Success = False
+                        SROC.ErrorContext = SC.ErrorContext
+                        Return SROC
+                    End If
                 Next
                 ''As with all other proxies, this means we need to leave "ReplyObject" false.
                 SROC.ReplyObject = False
@@ -305,7 +310,7 @@ Partial Public Class HireProxy
 #Region "Functions to get Lists of Models"
     Async Function GetHireModelListByAcademicYearAsync(AcademicYear As Guid) As _
          Task(Of ServerModelListReplyContext(Of HireModel))
-        Dim Params As String = $"AcademicYear={AcademicYear}" & vbTab & vbTab
+        Dim Params As String = $"AcademicYear={AcademicYear}"
         Return Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByAcademicYear", Params).ConfigureAwait(False)
     End Function
 
