@@ -68,7 +68,12 @@ Partial Public Class InterestSourceProxy : Inherits TortenixBaseProxy
         ' one.
         Dim InterestSourceSQLList = InterestSourceModel.GetCreateSQLite(UseMasterDatabase)
         For Each CmdSQL In InterestSourceSQLList
-          LocalDatabase.ExecuteLocalSQL(CmdSQL, db.Connection)
+          Dim CreateReply = LocalDatabase.ExecuteLocalSQL(CmdSQL, db.Connection)
+          If Not CreateReply.Success Then
+            Reply.Success = False
+            Reply.ErrorContext = CreateReply.ErrorContext
+            Return Reply
+          End If
         Next
         ' False tells the caller the table was just created and is empty.
         Reply.ReplyObject = False
@@ -157,7 +162,7 @@ Partial Public Class InterestSourceProxy : Inherits TortenixBaseProxy
                   UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                 Else
                   UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                  UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", InterestSourceModel.LastSyncDateTime)
+                  UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", InterestSourceModel.LastSyncDateTime))
                 End If
                 Await UpdateCommand.ExecuteNonQueryAsync
               Catch ex As Exception
@@ -176,7 +181,7 @@ Partial Public Class InterestSourceProxy : Inherits TortenixBaseProxy
                   AddCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                   AddCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                 Else
-                  AddCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                  AddCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                   AddCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", InterestSourceModel.LastSyncDateTime))
                 End If
                 Await AddCommand.ExecuteNonQueryAsync
@@ -184,10 +189,9 @@ Partial Public Class InterestSourceProxy : Inherits TortenixBaseProxy
                 Reply.Success = False
                 Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 Reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(AddCommand)
-                ' A failed insert leaves the loop and still reaches the Commit below, so rows
-                ' written earlier in this call are kept. A failed lookup or update returns inside
-                ' the transaction's Using block instead, so nothing from this call is committed.
-                Exit For
+                ' Like a failed lookup or update, a failed insert returns inside the
+                ' transaction's Using block, so nothing from this call is committed.
+                Return Reply
               End Try
             End If
           Next
@@ -195,6 +199,7 @@ Partial Public Class InterestSourceProxy : Inherits TortenixBaseProxy
           Reply.Success = False
           Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
           Reply.ErrorContext.AdditionalInformation = "Connection String : " & DB.Connection.ConnectionString
+          Return Reply
         End Try
         Trans.Commit()
       End Using
