@@ -75,7 +75,12 @@ Partial Public Class IssueAreaProxy
                 End If
                 Dim SQLCreateTables As List(Of String) = IssueAreaModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sql As String In SQLCreateTables
-                    LocalDatabase.ExecuteLocalSQL(sql, V1DB.Connection)
+                    Dim createResponse As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, V1DB.Connection)
+                    If Not createResponse.Success Then
+                        Replyobject.Success = False
+                        Replyobject.ErrorContext = createResponse.ErrorContext
+                        Return Replyobject
+                    End If
                 Next
                 ' False signals that the table is freshly created and holds no rows.
                 Replyobject.ReplyObject = False
@@ -173,7 +178,7 @@ Partial Public Class IssueAreaProxy
                                             UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                         Else
                                             UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+                                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
                                         End If
 
                                         Await UpdateCommand.ExecuteNonQueryAsync
@@ -188,7 +193,7 @@ Partial Public Class IssueAreaProxy
                                             InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                         Else
-                                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
                                         End If
                                         Await InsertCommand.ExecuteNonQueryAsync
@@ -202,6 +207,7 @@ Partial Public Class IssueAreaProxy
                     ReplyObject.Success = False
                     ReplyObject.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                     ReplyObject.ErrorContext.AdditionalInformation = $"Data Source : {V1DB.Connection.DataSource}"
+                    Return ReplyObject
                 End Try
                 trans.Commit()
             End Using
