@@ -60,7 +60,12 @@ Public Class IssueClassificationProxy
 
                 Dim SQLCreate = models.IssueClassificationModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each SQL In SQLCreate
-                    LocalDatabase.executeLocalSQL(SQL, c.Connection)
+                    Dim CreateTableCSR = LocalDatabase.executeLocalSQL(SQL, c.Connection)
+                    If CreateTableCSR.Success = False Then
+                        ReturnObject.success = False
+                        ReturnObject.ErrorContext = CreateTableCSR.ErrorContext
+                        Return ReturnObject
+                    End If
                 Next
                 ' False tells the caller the table is new, so local data has to be fetched again.
                 ReturnObject.ReplyObject = False
@@ -156,7 +161,7 @@ Public Class IssueClassificationProxy
                             SQLITEcmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                         Else
                             SQLITEcmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                            SQLITEcmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", row.LastSyncDateTime)
+                            SQLITEcmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{row.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                         End If
                         Try
                             Await SQLITEcmdUpdate.ExecuteNonQueryAsync
@@ -184,6 +189,7 @@ Public Class IssueClassificationProxy
                             ReturnObject.Success = False
                             ReturnObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                             ReturnObject.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLITEcmdInsert)
+                            Return ReturnObject
                         End Try
 
                     End If
@@ -192,6 +198,7 @@ Public Class IssueClassificationProxy
                 ReturnObject.Success = False
                 ReturnObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                 ReturnObject.ErrorContext.AdditionalInformation = "Connection String : " & c.Connection.ConnectionString
+                Return ReturnObject
             End Try
             tran.Commit()
         End Using
