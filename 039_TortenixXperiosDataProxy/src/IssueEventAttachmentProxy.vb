@@ -86,7 +86,12 @@ Public Class IssueEventAttachmentProxy
                 ' connection.
                 Dim ModelInstifySQL = IssueEventAttachmentModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each sql In ModelInstifySQL
-                    LocalDatabase.ExecuteLocalSQL(sql, TempConnection.Connection)
+                    Dim CreateModel = LocalDatabase.ExecuteLocalSQL(sql, TempConnection.Connection)
+                    If Not CreateModel.Success Then
+                        ThisReply.Success = False
+                        ThisReply.ErrorContext = CreateModel.ErrorContext
+                        Return ThisReply
+                    End If
                 Next
                 ' False tells the caller that the table was created by this call.
                 ThisReply.ReplyObject = False
@@ -210,7 +215,7 @@ Public Class IssueEventAttachmentProxy
                                                 ' keeps millisecond precision and sorts correctly as
                                                 ' text.
                                                 cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", i.LastSyncDateTime)
+                                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{i.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                             End If
                                             Await cmdUpdate.ExecuteNonQueryAsync
                                         Catch ex As Exception
@@ -230,7 +235,7 @@ Public Class IssueEventAttachmentProxy
                                                 cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                             Else
-                                                cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                                cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                                 cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{i.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                             End If
                                             Await cmdInsert.ExecuteNonQueryAsync
@@ -238,7 +243,7 @@ Public Class IssueEventAttachmentProxy
                                             ThisReply.Success = False
                                             ThisReply.ErrorContext = GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
                                             ThisReply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(cmdInsert)
-                                            Exit For
+                                            Return ThisReply
                                         End Try
                                     End If
 
@@ -250,6 +255,7 @@ Public Class IssueEventAttachmentProxy
                     ThisReply.Success = False
                     ThisReply.ErrorContext = GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString())
                     ThisReply.ErrorContext.AdditionalInformation = "Connection String : " & tempConnection.Connection.ConnectionString
+                    Return ThisReply
                 End Try
                 trans.Commit()
             End Using
@@ -490,7 +496,7 @@ Public Class IssueEventAttachmentProxy
     ''' </summary>
     ''' <returns></returns>
     Public Async Function GetIssueEventAttachmentModelListByIssueEventIDAsync(ByVal IssueEventID As Guid) As Task(Of ServerModelListReplyContext(Of IssueEventAttachmentModel))
-        Dim RouteSuffix As String = $"IssueEventID={IssueEventID}" & vbTab & vbTab
+        Dim RouteSuffix As String = $"IssueEventID={IssueEventID}"
         Dim ThisReply = Await Me.GetModelListAsync(Of IssueEventAttachmentModel)("IssueEventAttachment/GetIssueEventAttachmentModelListByIssueEventID", RouteSuffix).ConfigureAwait(False)
         Return ThisReply
     End Function
