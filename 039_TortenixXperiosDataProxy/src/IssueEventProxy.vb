@@ -68,7 +68,12 @@ Public Class IssueEventProxy
 
                 Dim SQLList = IssueEventModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sql In SQLList
-                    LocalDatabase.ExecuteLocalSQL(sql, LDB.Connection)
+                    Dim CreateR = LocalDatabase.ExecuteLocalSQL(sql, LDB.Connection)
+                    If CreateR.Success = False Then
+                        RC.Success = False
+                        RC.ErrorContext = CreateR.ErrorContext
+                        Return RC
+                    End If
                 Next
 
                 ' False tells the caller the table was just built and is empty.
@@ -212,7 +217,7 @@ Public Class IssueEventProxy
                                                 UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                             Else
                                                 UpdateCMD.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                                UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", IssueEventModel.LastSyncDateTime)
+                                                UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{IssueEventModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                             End If
 
                                             Await UpdateCMD.ExecuteNonQueryAsync
@@ -239,7 +244,7 @@ Public Class IssueEventProxy
                                                 InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                             Else
-                                                InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                                InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                                 InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{IssueEventModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                             End If
                                             Await InsertCMD.ExecuteNonQueryAsync
@@ -247,7 +252,7 @@ Public Class IssueEventProxy
                                             RC.Success = False
                                             RC.ErrorContext = GetErrorContext(Ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             RC.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(InsertCMD)
-                                            Exit For
+                                            Return RC
                                         End Try
                                     End If
                                 Next
@@ -258,6 +263,7 @@ Public Class IssueEventProxy
                     RC.Success = False
                     RC.ErrorContext = GetErrorContext(Ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     RC.ErrorContext.AdditionalInformation = "Connection String : " & DBC.Connection.ConnectionString
+                    Return RC
                 End Try
                 TR.Commit()
             End Using
@@ -474,12 +480,12 @@ Public Class IssueEventProxy
 
     Public Async Function GetIssueEventModelListByIssueIDAsync(ByVal IssueID As Guid) As Task(Of ServerModelListReplyContext(Of IssueEventModel))
         Dim Predicate As String = $"IssueID={IssueID}"
-        Return Await GetModelListAsync(Of IssueEventModel)("IssueEvent/GetIssueEventModelListByIssueID", Predicate & vbTab & vbTab).ConfigureAwait(False)
+        Return Await GetModelListAsync(Of IssueEventModel)("IssueEvent/GetIssueEventModelListByIssueID", Predicate).ConfigureAwait(False)
     End Function
 
     Public Async Function GetIssueEventModelListByIssueEventIDAsync(ByVal IssueEventID As Guid) As Task(Of ServerModelListReplyContext(Of IssueEventModel))
         Dim Predicate As String = $"IssueEventID={IssueEventID}"
-        Return Await GetModelListAsync(Of IssueEventModel)("IssueEvent/GetIssueEventModelListByIssueEventID", Predicate & vbTab & vbTab).ConfigureAwait(False)
+        Return Await GetModelListAsync(Of IssueEventModel)("IssueEvent/GetIssueEventModelListByIssueEventID", Predicate).ConfigureAwait(False)
     End Function
 
 
