@@ -65,7 +65,12 @@ Public Class IssueKnownProxy
         Dim oSQLs As List(Of String) = IssueKnownModel.GetCreateSQLite(UseMasterDatabase)
 
         For Each oSQL As String In oSQLs
-          LocalDatabase.ExecuteLocalSQL(oSQL, oConnection.Connection)
+          Dim oCreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(oSQL, oConnection.Connection)
+          If Not oCreateReply.Success Then
+            oResult.Success = False
+            oResult.ErrorContext = oCreateReply.ErrorContext
+            Return oResult
+          End If
         Next
 
         oResult.ReplyObject = False
@@ -192,7 +197,7 @@ Public Class IssueKnownProxy
                 oResult.Success = False
                 oResult.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod().ToString())
                 oResult.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(oInsertCommand)
-                Exit For
+                Return oResult
               End Try
             End If
           Next
@@ -200,6 +205,7 @@ Public Class IssueKnownProxy
           oResult.Success = False
           oResult.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod().ToString())
           oResult.ErrorContext.AdditionalInformation = "Connection String : " & oConnection.Connection.ConnectionString
+          Return oResult
         End Try
         oTransaction.Commit()
       End Using
