@@ -73,7 +73,12 @@ Public Class IssueProxy
 				' The create statements come from IssueModel and run in order on the same
 				' connection.
 				For Each SQL In CreateSQL
-					LocalDatabase.ExecuteLocalSQL(SQL, DBCMain.Connection)
+					Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQL, DBCMain.Connection)
+					If Not CreateReply.Success Then
+						ReplyContext.Success = False
+						ReplyContext.ErrorContext = CreateReply.ErrorContext
+						Return ReplyContext
+					End If
 				Next
 				ReplyContext.ReplyObject = False
 			End If
@@ -182,12 +187,12 @@ Public Class IssueProxy
 	End Function
 
 	Public Async Function GetIssueModelListByIssueSeverityAsync(ByVal IssueSeverity As Guid) As Task(Of ServerModelListReplyContext(Of IssueModel))
-		Dim GetParameters = $"IssueSeverity={IssueSeverity}		"
+		Dim GetParameters = $"IssueSeverity={IssueSeverity}"
 		Return Await GetModelListAsync(Of IssueModel)("Issue/GetIssueModelListByIssueSeverity", GetParameters).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetIssueModelListByIssueTeamAsync(ByVal IssueTeam As Guid) As Task(Of ServerModelListReplyContext(Of IssueModel))
-		Dim GetParameters = $"IssueTeam={IssueTeam}		"
+		Dim GetParameters = $"IssueTeam={IssueTeam}"
 		Return Await GetModelListAsync(Of IssueModel)("Issue/GetIssueModelListByIssueTeam", GetParameters).ConfigureAwait(False)
 	End Function
 
@@ -201,7 +206,7 @@ Public Class IssueProxy
 	End Function
 
 	Public Async Function GetIssueModelListByIssueStatusAsync(ByVal IssueStatus As String) As Task(Of ServerModelListReplyContext(Of IssueModel))
-		Dim GetParameters = $"IssueStatus={IssueStatus}"
+		Dim GetParameters = $"IssueStatus={Uri.EscapeDataString(If(IssueStatus, ""))}"
 		Return Await GetModelListAsync(Of IssueModel)("Issue/GetIssueModelListByIssueStatus", GetParameters).ConfigureAwait(False)
 	End Function
 
@@ -331,7 +336,7 @@ Public Class IssueProxy
 									UpdCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
 								Else
 									UpdCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-									UpdCmd.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+									UpdCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 								End If
 								Try
 									Await UpdCmd.ExecuteNonQueryAsync
@@ -367,7 +372,7 @@ Public Class IssueProxy
 									InsCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 									InsCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
 								Else
-									InsCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now())
+									InsCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
 									InsCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 								End If
 								Try
@@ -376,7 +381,7 @@ Public Class IssueProxy
 									ReplyContext.Success = False
 									ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod().ToString)
 									ReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsCmd)
-									Exit For
+									Return ReplyContext
 								End Try
 							End If
 						Next
@@ -384,6 +389,7 @@ Public Class IssueProxy
 						ReplyContext.Success = False
 						ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod().ToString)
 						ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & DBCMain.Connection.ConnectionString
+						Return ReplyContext
 					End Try
 
 
@@ -618,22 +624,22 @@ Public Class IssueProxy
 
 
 	Public Async Function GetIssueModelListByAllocatedToContactIDAsync(ByVal AllocatedToContactID As Guid) As Task(Of ServerModelListReplyContext(Of IssueModel))
-		Dim GetParameters = $"AllocatedToContactID={AllocatedToContactID}		"
+		Dim GetParameters = $"AllocatedToContactID={AllocatedToContactID}"
 		Return Await GetModelListAsync(Of IssueModel)("Issue/GetIssueModelListByAllocatedToContactID", GetParameters).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetIssueModelListByCustomerIDAsync(ByVal CustomerID As Guid) As Task(Of ServerModelListReplyContext(Of IssueModel))
-		Dim GetParameters = $"CustomerID={CustomerID}		"
+		Dim GetParameters = $"CustomerID={CustomerID}"
 		Return Await GetModelListAsync(Of IssueModel)("Issue/GetIssueModelListByCustomerID", GetParameters).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetIssueModelListByIssueAreaAsync(ByVal IssueArea As Guid) As Task(Of ServerModelListReplyContext(Of IssueModel))
-		Dim GetParameters = $"IssueArea={IssueArea}		"
+		Dim GetParameters = $"IssueArea={IssueArea}"
 		Return Await GetModelListAsync(Of IssueModel)("Issue/GetIssueModelListByIssueArea", GetParameters).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetIssueModelListByIssueClassificationAsync(ByVal IssueClassification As Guid) As Task(Of ServerModelListReplyContext(Of IssueModel))
-		Dim GetParameters = $"IssueClassification={IssueClassification}		"
+		Dim GetParameters = $"IssueClassification={IssueClassification}"
 		Return Await GetModelListAsync(Of IssueModel)("Issue/GetIssueModelListByIssueClassification", GetParameters).ConfigureAwait(False)
 	End Function
 
