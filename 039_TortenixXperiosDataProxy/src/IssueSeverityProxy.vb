@@ -69,7 +69,12 @@ Public Class IssueSeverityProxy
         'Create the table using the version-specific SQL list
         Dim CreateSQLList As List(Of String) = IssueSeverityModel.GetCreateSQLite(UseMasterDatabase)
         For Each CreateSQL As String In CreateSQLList
-          LocalDatabase.ExecuteLocalSQL(CreateSQL, MyConnection.Connection)
+          Dim CreateTableReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(CreateSQL, MyConnection.Connection)
+          If CreateTableReply.Success = False Then
+            ServerReply.Success = False
+            ServerReply.ErrorContext = CreateTableReply.ErrorContext
+            Return ServerReply
+          End If
         Next
         ' False tells the caller the table was just created empty and needs a full load. True
         ' means the existing table already matched the expected version.
@@ -164,7 +169,7 @@ Public Class IssueSeverityProxy
                   UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                 Else
                   UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                  UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", IssueSeverityModel.LastSyncDateTime)
+                  UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", IssueSeverityModel.LastSyncDateTime))
                 End If
                 ' The update leaves RecordDeleted untouched, so a row already flagged as deleted
                 ' stays hidden from lookups.
@@ -187,7 +192,7 @@ Public Class IssueSeverityProxy
                   InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                   InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                 Else
-                  InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                  InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                   InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", IssueSeverityModel.LastSyncDateTime))
                 End If
                 Await InsertCommand.ExecuteNonQueryAsync()
@@ -195,9 +200,7 @@ Public Class IssueSeverityProxy
                 ServerReply.Success = False
                 ServerReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 ServerReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCommand)
-                ' An insert failure ends the loop. The rows already written are still committed
-                ' below.
-                Exit For
+                Return ServerReply
               End Try
             End If
           Next
@@ -205,6 +208,7 @@ Public Class IssueSeverityProxy
           ServerReply.Success = False
           ServerReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
           ServerReply.ErrorContext.AdditionalInformation = "Connection String : " & SyncDatabaseConnection.Connection.ConnectionString
+          Return ServerReply
         End Try
         Transaction.Commit()
       End Using
