@@ -67,7 +67,12 @@ Partial Public Class IssueTeamMemberProxy
                 ' connection.
                 Dim sqlStatements = IssueTeamMemberModel.GetCreateSQLite(UseMasterDatabase)
 				For Each sql As String In sqlStatements
-					LocalDatabase.ExecuteLocalSQL(sql, con.Connection)
+					Dim rsCreate = LocalDatabase.ExecuteLocalSQL(sql, con.Connection)
+					If Not rsCreate.Success Then
+						rv.Success = False
+						rv.ErrorContext = rsCreate.ErrorContext
+						Return rv
+					End If
 				Next
 				rv.ReplyObject = False
 			End If
@@ -120,9 +125,8 @@ Partial Public Class IssueTeamMemberProxy
 			TableName = TableName + "Master"
 		End If
 		Using cn As New DatabaseConnection
-			' One transaction covers the whole list. A failed existence check or update returns
-			' before Commit, and disposing the transaction then discards the whole batch. A failed
-			' insert only leaves the loop, so rows written before it are still committed.
+			' One transaction covers the whole list. A failed existence check, update or insert
+			' returns before Commit, and disposing the transaction then discards the whole batch.
 			Using cmd = cn.Connection.BeginTransaction(True)
 
 				'Count SQL Command
@@ -179,7 +183,7 @@ Partial Public Class IssueTeamMemberProxy
 									sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Now:yyyy-MM-dd HH:mm:ss.fff}")
 								Else
 									sqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Now:yyyy-MM-dd HH:mm:ss.fff}")
-									sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+									sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{model.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 								End If
 
 								Await sqlUpdate.ExecuteNonQueryAsync()
@@ -199,7 +203,7 @@ Partial Public Class IssueTeamMemberProxy
 									sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 									sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{Now:yyyy-MM-dd HH:mm:ss.fff}")
 								Else
-									sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", Now)
+									sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Now:yyyy-MM-dd HH:mm:ss.fff}")
 									sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{model.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 								End If
 
@@ -208,7 +212,7 @@ Partial Public Class IssueTeamMemberProxy
 								rv.Success = False
 								rv.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 								rv.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(sqlInsert)
-								Exit For
+								Return rv
 							End Try
 						End If
 					Next
@@ -218,6 +222,7 @@ Partial Public Class IssueTeamMemberProxy
 					rv.Success = False
 					rv.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 					rv.ErrorContext.AdditionalInformation = "Connection String : " & cn.Connection.ConnectionString
+					Return rv
 				End Try
 				cmd.Commit()
 			End Using
@@ -399,14 +404,14 @@ Partial Public Class IssueTeamMemberProxy
 
 	Public Async Function GetIssueTeamMemberModelListByIssueTeamAsync(ByVal IssueTeam As System.Guid) As Task(Of ServerModelListReplyContext(Of IssueTeamMemberModel))
 		Dim rv As ServerModelListReplyContext(Of IssueTeamMemberModel)
-		Dim queryString = $"IssueTeam={IssueTeam}		"
+		Dim queryString = $"IssueTeam={IssueTeam}"
 		rv = Await GetModelListAsync(Of IssueTeamMemberModel)("IssueTeamMember/GetIssueTeamMemberModelListByIssueTeam", queryString).ConfigureAwait(False)
 		Return rv
 	End Function
 
 	Public Async Function GetIssueTeamMemberModelListByUserIDAsync(ByVal UserID As System.Guid) As Task(Of ServerModelListReplyContext(Of IssueTeamMemberModel))
 		Dim rv As ServerModelListReplyContext(Of IssueTeamMemberModel)
-		Dim queryString = $"UserID={UserID}		"
+		Dim queryString = $"UserID={UserID}"
 		rv = Await GetModelListAsync(Of IssueTeamMemberModel)("IssueTeamMember/GetIssueTeamMemberModelListByUserID", queryString).ConfigureAwait(False)
 		Return rv
 	End Function
