@@ -61,7 +61,12 @@ Public Class IssueTeamProxy
                 'create the new definitions and exit
                 Dim sql As List(Of String) = IssueTeamModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each line As String In sql
-                    ExecuteLocalSQL(line, conn.Connection)
+                    Dim rsCreate As ServerReplyContext = ExecuteLocalSQL(line, conn.Connection)
+                    If rsCreate.Success = False Then
+                        bln.Success = False
+                        bln.ErrorContext = rsCreate.ErrorContext
+                        Return bln
+                    End If
                 Next
 
                 'since we created the table we can get all from the new baseDate
@@ -148,7 +153,7 @@ Public Class IssueTeamProxy
                                     cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", itm.LastSyncDateTime)
+                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", itm.LastSyncDateTime))
                                 End If
                                 Await cmdUpdate.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -169,12 +174,7 @@ Public Class IssueTeamProxy
                                     cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    ' ModifiedDateTime is bound here as a DateTime rather than as
-                                    ' the formatted string the update path uses, and
-                                    ' LastSyncDateTime is formatted here but passed raw on update.
-                                    ' The provider chooses the stored text form for the raw
-                                    ' values.
-                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", itm.LastSyncDateTime))
                                 End If
                                 Await cmdInsert.ExecuteNonQueryAsync()
@@ -182,9 +182,7 @@ Public Class IssueTeamProxy
                                 rc.Success = False
                                 rc.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod().ToString())
                                 rc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
-                                ' Unlike the select and update failures, this leaves the loop and
-                                ' falls through to the commit.
-                                Exit For
+                                Return rc
                             End Try
                         End If
                     Next
@@ -194,11 +192,10 @@ Public Class IssueTeamProxy
                     ' A failure outside the per-command handlers carries the connection string,
                     ' not a command dump.
                     rc.ErrorContext.AdditionalInformation = "Connection String : " & conn.Connection.ConnectionString
+                    Return rc
                 End Try
-                ' Reached after an insert failure too, because that path leaves the loop with Exit
-                ' For, so rows written before the failing item are kept. The select and update
-                ' failure paths return earlier, and the transaction is disposed without this
-                ' commit.
+                ' Every failure path returns earlier, and the transaction is disposed without
+                ' this commit.
                 trans.Commit()
             End Using
         End Using
