@@ -91,7 +91,12 @@ Public Class JobRoleProxy
                 Dim CreateSQL As List(Of String) = JobRoleModel.GetCreateSQLite(UseMasterDatabase)
                 ' Create statements run in list order.
                 For Each s As String In CreateSQL
-                    LocalDatabase.ExecuteLocalSQL(s, DBConnection.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(s, DBConnection.Connection)
+                    If Not CreateReply.Success Then
+                        Reply.Success = False
+                        Reply.ErrorContext = CreateReply.ErrorContext
+                        Return Reply
+                    End If
                 Next
 
                 ' False tells the caller the table was just created and is therefore empty.
@@ -216,7 +221,7 @@ Public Class JobRoleProxy
                                     SQLiteUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     SQLiteUpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    SQLiteUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                    SQLiteUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
 
                                 ' The WHERE clause matches on JobRole, so setting JobRole
@@ -242,7 +247,7 @@ Public Class JobRoleProxy
                                     SQLiteInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     SQLiteInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    SQLiteInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    SQLiteInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     SQLiteInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
 
@@ -252,7 +257,7 @@ Public Class JobRoleProxy
                                 Reply.Success = False
                                 Reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 Reply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(SQLiteInsertCmd)
-                                Exit For
+                                Return Reply
                             End Try
 
                         End If
@@ -263,6 +268,7 @@ Public Class JobRoleProxy
                     Reply.Success = False
                     Reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     Reply.ErrorContext.AdditionalInformation = $"Connection String : {DBConnection.Connection.ConnectionString}"
+                    Return Reply
                 End Try
 
                 tran.Commit()
