@@ -70,7 +70,12 @@ Partial Public Class LanguageProxy
 				Dim createSQL As List(Of String) = Tortenix.Xperios.Models.LanguageModel.GetCreateSQLite(UseMasterDatabase)
 
 				For Each s In createSQL
-					LocalDatabase.ExecuteLocalSQL(s, db.Connection)
+					Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(s, db.Connection)
+					If CreateReply.Success = False Then
+						reply.Success = False
+						reply.ErrorContext = CreateReply.ErrorContext
+						Return reply
+					End If
 				Next
 
 				' False tells the caller the table was created in this call rather than found
@@ -186,7 +191,7 @@ Partial Public Class LanguageProxy
 												updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 											Else
 												updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-												updateCmd.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+												updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
 											End If
 
 											Await updateCmd.ExecuteNonQueryAsync
@@ -209,7 +214,7 @@ Partial Public Class LanguageProxy
 												insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 												insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 											Else
-												insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+												insertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 												insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
 											End If
 											Await insertCmd.ExecuteNonQueryAsync
@@ -217,7 +222,7 @@ Partial Public Class LanguageProxy
 											reply.Success = False
 											reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
 											reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCmd)
-											Exit Try
+											Return reply
 										End Try
 									End If
 
@@ -227,6 +232,7 @@ Partial Public Class LanguageProxy
 								reply.Success = False
 								reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
 								reply.ErrorContext.AdditionalInformation = $"Connection String : {db.Connection.ConnectionString}"
+								Return reply
 							End Try
 
 							transaction.Commit()
