@@ -72,7 +72,12 @@ Public Class LearningDurationProxy
 
                 Dim SQLList As List(Of String) = Models.LearningDurationModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each SQL In SQLList
-                    LocalDatabase.ExecuteLocalSQL(SQL, dbConnection.Connection)
+                    Dim CreateTableResponse = LocalDatabase.ExecuteLocalSQL(SQL, dbConnection.Connection)
+                    If (CreateTableResponse.Success = False) Then
+                        Context.Success = False
+                        Context.ErrorContext = CreateTableResponse.ErrorContext
+                        Return Context
+                    End If
                 Next
                 ' False tells the caller the table was recreated in this call, so any rows it
                 ' held before are gone.
@@ -163,7 +168,7 @@ Public Class LearningDurationProxy
                                             UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                         Else
                                             UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                         End If
                                         Await UpdateCommand.ExecuteNonQueryAsync()
                                     Else
@@ -176,7 +181,7 @@ Public Class LearningDurationProxy
                                             InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                         Else
-                                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                         End If
                                         Await InsertCommand.ExecuteNonQueryAsync()
