@@ -78,7 +78,12 @@ Partial Public Class LearningMethodProxy
                 Dim lSQLList As List(Of String) = Models.LearningMethodModel.GetCreateSQLite(Me.UseMasterDatabase)
 
                 For Each lSQL In lSQLList
-                    LocalDatabase.ExecuteLocalSQL(lSQL, lConn.Connection)
+                    Dim lCreateRes As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(lSQL, lConn.Connection)
+                    If Not lCreateRes.Success Then
+                        lResults.Success = False
+                        lResults.ErrorContext = lCreateRes.ErrorContext
+                        Return lResults
+                    End If
                 Next
                 ' False tells the caller the table was just created or rebuilt and holds no data.
                 ' True means it already existed at the current version.
@@ -215,7 +220,7 @@ Partial Public Class LearningMethodProxy
                                     lUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     lUpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    lUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", lModel.LastSyncDateTime)
+                                    lUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", lModel.LastSyncDateTime))
                                 End If
 
                                 Await lUpdateCmd.ExecuteNonQueryAsync
@@ -238,7 +243,7 @@ Partial Public Class LearningMethodProxy
                                     lInsCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     lInsCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    lInsCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    lInsCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     lInsCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", lModel.LastSyncDateTime))
                                 End If
 
@@ -247,10 +252,7 @@ Partial Public Class LearningMethodProxy
                                 lres.Success = False
                                 lres.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 lres.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(lInsCmd)
-                                ' An insert failure only leaves the loop, so the commit below
-                                ' still runs and the rows written before it are kept. lres still
-                                ' reports the failure.
-                                Exit For
+                                Return lres
                             End Try
 
                         End If
@@ -260,10 +262,9 @@ Partial Public Class LearningMethodProxy
                     lres.Success = False
                     lres.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     lres.ErrorContext.AdditionalInformation = "Connection String : " & lConn.Connection.ConnectionString
+                    Return lres
                 End Try
 
-                ' The commit is also reached after the outer catch, so whatever was written before
-                ' that exception is kept.
                 lTrans.Commit()
 
             End Using
