@@ -84,7 +84,12 @@ Public Class LeaveReasonProxy
                 TableCreateSQL = LeaveReasonModel.GetCreateSQLite(Me.UseMasterDatabase)
                 ' The model may supply several statements; they run in list order.
                 For Each SQL In TableCreateSQL
-                    LocalDatabase.ExecuteLocalSQL(SQL, DBC.Connection)
+                    Dim CreateResult As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQL, DBC.Connection)
+                    If CreateResult.Success = False Then
+                        Reply.Success = False
+                        Reply.ErrorContext = CreateResult.ErrorContext
+                        Return Reply
+                    End If
                 Next
 
                 Reply.ReplyObject = False
@@ -239,7 +244,7 @@ Public Class LeaveReasonProxy
                                     updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     ' The model's previous sync time is carried over unchanged, so
                                     ' only ModifiedDateTime marks the row as changed.
-                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
                                 End If
 
 
@@ -281,7 +286,7 @@ Public Class LeaveReasonProxy
                                     ''#5.3.2.4 Setting record Out of Sync (here we need to mark the insert as needing to be sent
                                     ''The client is now the authority on this record. By setting the standard fields values as follows, we inform the sync service 
                                     ''that the record needs to be syncronised with the server.
-                                    InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
 
                                 End If
@@ -292,12 +297,10 @@ Public Class LeaveReasonProxy
                                 Reply.Success = False
                                 Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                 Reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCmd)
-                                ' Unlike an existence-check or update failure, which returns
-                                ' before Commit so disposing the uncommitted transaction rolls it
-                                ' back, an insert failure only leaves the loop and falls through
-                                ' to Commit, so rows written earlier in the list are kept while
-                                ' Reply reports failure.
-                                Exit For
+                                ' Like an existence-check or update failure, this returns
+                                ' before Commit, so disposing the uncommitted transaction rolls
+                                ' it back.
+                                Return Reply
                             End Try
 
                         End If
@@ -305,10 +308,10 @@ Public Class LeaveReasonProxy
                     Next
 
                 Catch ex As Exception
-                    ' Reply is marked failed, yet execution still reaches Commit below.
                     Reply.Success = False
                     Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                     Reply.ErrorContext.AdditionalInformation = "Connection String : " & DBC.Connection.ConnectionString
+                    Return Reply
                 End Try
 
                 Trans.Commit()
