@@ -76,7 +76,12 @@ Public Class LeaveRequestInfoProxy
                 'create the table
                 Dim CreateTableSQL As List(Of String) = LeaveRequestInfoModel.GetCreateSQLite(UseMasterDatabase)
                 For Each TableSQL In CreateTableSQL
-                    LocalDatabase.ExecuteLocalSQL(TableSQL, cn.Connection)
+                    Dim CreateTableReply = LocalDatabase.ExecuteLocalSQL(TableSQL, cn.Connection)
+                    If Not CreateTableReply.Success Then
+                        ReturnObject.Success = False
+                        ReturnObject.ErrorContext = CreateTableReply.ErrorContext
+                        Return ReturnObject
+                    End If
                 Next
                 ' False tells the caller the local rows are gone and must be reloaded.
                 ReturnObject.ReplyObject = False 'Local DB has changed (table recreated) or has been removed 
@@ -244,10 +249,7 @@ Public Class LeaveRequestInfoProxy
                                         ReturnObject.Success = False
                                         ReturnObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                         ReturnObject.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cInsertCommand)
-                                        ' An insert failure ends the loop instead of returning.
-                                        ' Rows written before it are still committed by the Commit
-                                        ' below.
-                                        Exit For
+                                        Return ReturnObject
                                     End Try
 
                                 End If
@@ -259,8 +261,8 @@ Public Class LeaveRequestInfoProxy
                             ' Any other failure is reported with the connection string instead of
                             ' a command.
                             ReturnObject.ErrorContext.AdditionalInformation = "Connection String : " & ccn.Connection.ConnectionString
+                            Return ReturnObject
                         End Try
-                        ' Commit runs whether or not an error was recorded above.
                         ctransaction.Commit()
                     End Using
                 End Using
