@@ -88,11 +88,14 @@ Public Class LeaveRequestProxy
 
                 Dim createSQLCommands = LeaveRequestModel.GetCreateSQLite(UseMasterDatabase)
 
-                ' The results of the create commands are not inspected, so the reply here
-                ' depends only on the version check and the drop.
                 For Each cmd In createSQLCommands
 
-                    LocalDatabase.ExecuteLocalSQL(cmd, cn.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(cmd, cn.Connection)
+                    If Not createReply.Success Then
+                        replyObject.Success = False
+                        replyObject.ErrorContext = createReply.ErrorContext
+                        Return replyObject
+                    End If
 
                 Next
 
@@ -221,7 +224,7 @@ Public Class LeaveRequestProxy
                                     updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
                                 Await updateCmd.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -245,7 +248,7 @@ Public Class LeaveRequestProxy
                                     insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
                                 Await insertCmd.ExecuteNonQueryAsync
@@ -253,10 +256,7 @@ Public Class LeaveRequestProxy
                                 replyObject.Success = False
                                 replyObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 replyObject.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCmd)
-                                ' Exit For falls through to the Commit below. Models written
-                                ' before the failing insert are kept, and later ones are not
-                                ' attempted.
-                                Exit For
+                                Return replyObject
                             End Try
                         End If
                     Next
@@ -264,10 +264,9 @@ Public Class LeaveRequestProxy
                     replyObject.Success = False
                     replyObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     replyObject.ErrorContext.AdditionalInformation = "Connection String : " & cn.Connection.ConnectionString
+                    Return replyObject
                 End Try
 
-                ' This runs even when the outer Catch recorded an error, so whatever executed
-                ' before the exception is committed.
                 dbt.Commit()
 
             End Using
@@ -518,7 +517,7 @@ Public Class LeaveRequestProxy
 
     Public Async Function GetLeaveRequestModelListByNonWorkingTimeAsync(NonWorkingTime As System.Guid) As Task(Of ServerModelListReplyContext(Of LeaveRequestModel))
 
-        Dim argList = String.Format("NonWorkingTime={0}" & vbTab & vbTab, NonWorkingTime)
+        Dim argList = String.Format("NonWorkingTime={0}", NonWorkingTime)
         Dim models = Await GetModelListAsync(Of LeaveRequestModel)("LeaveRequest/GetLeaveRequestModelListByNonWorkingTime", argList).ConfigureAwait(False)
         Return models
 
