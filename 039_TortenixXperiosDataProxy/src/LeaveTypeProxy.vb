@@ -68,7 +68,12 @@ Partial Public Class LeaveTypeProxy
                 Dim TableCMD As List(Of String) = LeaveTypeModel.GetCreateSQLite(Me.UseMasterDatabase)
                 'Create the New LeaveType table
                 For Each sql As String In TableCMD
-                    LocalDatabase.ExecuteLocalSQL(sql, conn.Connection)
+                    Dim csr As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, conn.Connection)
+                    If csr.Success = False Then
+                        sror.Success = False
+                        sror.ErrorContext = csr.ErrorContext
+                        Return sror
+                    End If
                 Next
                 'Table has been recreated blank.
                 sror.ReplyObject = False
@@ -218,6 +223,7 @@ Partial Public Class LeaveTypeProxy
                 srr.Success = False
                 srr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                 srr.ErrorContext.AdditionalInformation = "Connection String : " & dbConn.Connection.ConnectionString
+                Return srr
             End Try
             sqlTrans.Commit()
         End Using
