@@ -83,7 +83,12 @@ End Sub
                 Dim ScriptList As List(Of String) = LedgerCodeModel.GetCreateSQLite(UseMasterDatabase)
 
                 For Each scriptText As String In ScriptList
-                    LocalDatabase.ExecuteLocalSQL(scriptText, CN.Connection)
+                    Dim CreateRC = LocalDatabase.ExecuteLocalSQL(scriptText, CN.Connection)
+                    If Not CreateRC.Success Then
+                        RC.Success = False
+                        RC.ErrorContext = CreateRC.ErrorContext
+                        Return RC
+                    End If
                 Next
                 ' False tells the caller the table was recreated on this call, so earlier local
                 ' rows are gone. True means it was left untouched.
@@ -194,7 +199,7 @@ End Sub
                                     CmdUpdateRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     CmdUpdateRecord.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    CmdUpdateRecord.Parameters.AddWithValue("@LastSyncDateTime", LedgerCodeModel.LastSyncDateTime)
+                                    CmdUpdateRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", LedgerCodeModel.LastSyncDateTime))
                                 End If
                                 Await CmdUpdateRecord.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -215,7 +220,7 @@ End Sub
                                     CmdAddRecord.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     CmdAddRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    CmdAddRecord.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    CmdAddRecord.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     CmdAddRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", LedgerCodeModel.LastSyncDateTime))
                                 End If
                                 Await CmdAddRecord.ExecuteNonQueryAsync()
@@ -224,7 +229,7 @@ End Sub
                                 RC.Success = False
                                 RC.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
                                 RC.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(CmdAddRecord)
-                                Exit For
+                                Return RC
                             End Try
                         End If
                     Next
@@ -232,10 +237,10 @@ End Sub
                     RC.Success = False
                     RC.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
                     RC.ErrorContext.AdditionalInformation = "Connection String : " & CN.Connection.ConnectionString
+                    Return RC
                 End Try
-                ' This point is reached after the loop ends, after an insert failure stops it, or
-                ' after the outer catch. Rows written before then are committed. Only the Return
-                ' paths above skip the commit.
+                ' This point is reached only after the loop ends. The Return paths above skip
+                ' the commit.
                 TRAN.Commit()
             End Using
         End Using
