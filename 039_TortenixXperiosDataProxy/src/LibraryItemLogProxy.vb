@@ -38,13 +38,13 @@ Public Class LibraryItemLogProxy
     End Function
 
     Public Async Function GetLibraryItemLogModelListByContactIDAsync(ContactID As Guid) As Task(Of ServerModelListReplyContext(Of LibraryItemLogModel))
-        Dim Body As String = $"ContactID={ContactID}" & vbTab & vbTab
+        Dim Body As String = $"ContactID={ContactID}"
 
         Return Await GetModelListAsync(Of LibraryItemLogModel)("LibraryItemLog/GetLibraryItemLogModelListByContactID", Body).ConfigureAwait(False)
     End Function
 
     Public Async Function GetLibraryItemLogModelListByLibraryItemAsync(LibraryItem As Guid) As Task(Of ServerModelListReplyContext(Of LibraryItemLogModel))
-        Dim Body As String = $"LibraryItem={LibraryItem}" & vbTab & vbTab
+        Dim Body As String = $"LibraryItem={LibraryItem}"
 
         Return Await GetModelListAsync(Of LibraryItemLogModel)("LibraryItemLog/GetLibraryItemLogModelListByLibraryItem", Body).ConfigureAwait(False)
     End Function
@@ -96,7 +96,7 @@ Public Class LibraryItemLogProxy
         ' on the reply as well.
         Return_Context = New ServerModelReplyContext(Of LibraryItemLogModel) With {.Model = LogModel}
 
-        Dim UpdateResult As ServerReplyContext = Await UpdateLibraryItemLogModelAsync(LogModel)
+        Dim UpdateResult As ServerReplyContext = Await UpdateLibraryItemLogModelAsync(LogModel).ConfigureAwait(False)
 
         If UpdateResult.Success = False Then
             Return_Context.SetError(UpdateResult.ErrorContext, "")
