@@ -74,10 +74,13 @@ Public Class LibraryItemProxy
 
                 'Create Table
                 Dim SQLList As List(Of String) = GetCreateSQLite(UseMasterDatabase)
-                ' The results of the create statements are not checked here, so the reply does
-                ' not reflect whether creation succeeded.
                 For Each SQL As String In SQLList
-                    LocalDatabase.ExecuteLocalSQL(SQL, LocalConnection.Connection)
+                    Dim ct = LocalDatabase.ExecuteLocalSQL(SQL, LocalConnection.Connection)
+                    If Not ct.Success Then
+                        reply.Success = ct.Success
+                        reply.ErrorContext = ct.ErrorContext
+                        Return reply
+                    End If
                 Next
 
                 'Table Dropped or not exists - no records returned
@@ -277,7 +280,7 @@ Public Class LibraryItemProxy
                                                 UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             Else
                                                 UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                                UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", LibraryItemModel.LastSyncDateTime)
+                                                UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", LibraryItemModel.LastSyncDateTime))
                                             End If
 
                                             'Run update
@@ -342,7 +345,7 @@ Public Class LibraryItemProxy
                                                 InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             Else
-                                                InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                                InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                                 InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", LibraryItemModel.LastSyncDateTime))
                                             End If
 
@@ -354,25 +357,20 @@ Public Class LibraryItemProxy
                                             reply.Success = False
                                             reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCommand)
-                                            ' An insert failure leaves the loop with Exit For
-                                            ' instead of returning. Execution still reaches the
-                                            ' commit below, so items saved earlier in this list
-                                            ' are kept while the reply reports the failure. A
-                                            ' failed check or update returns from inside the
-                                            ' transaction's Using block, skipping the commit.
-                                            Exit For
+                                            ' Like a failed check or update, an insert failure
+                                            ' returns from inside the transaction's Using block,
+                                            ' skipping the commit.
+                                            Return reply
                                         End Try
 
                                     End If
                                 Next
 
                             Catch ex As Exception
-                                ' This path also falls through to the commit below. Rows
-                                ' written before the exception stay in the local table, and
-                                ' the reply carries the error.
                                 reply.Success = False
                                 reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 reply.ErrorContext.AdditionalInformation = "Connection String : " & LocalConnection.Connection.ConnectionString
+                                Return reply
                             End Try
 
 
