@@ -66,7 +66,12 @@ Partial Public Class LocalAuthorityProxy
                 Dim CreateSQLite As List(Of String) = LocalAuthorityModel.GetCreateSQLite(UseMasterDatabase)
 
                 For Each iLine As String In CreateSQLite
-                    LocalDatabase.ExecuteLocalSQL(iLine, dbc.Connection)
+                    Dim rspCreateTable = LocalDatabase.ExecuteLocalSQL(iLine, dbc.Connection)
+                    If rspCreateTable.Success = False Then
+                        lsr.Success = False
+                        lsr.ErrorContext = rspCreateTable.ErrorContext
+                        Return lsr
+                    End If
                 Next
                 lsr.ReplyObject = False
             End If
@@ -151,7 +156,7 @@ Partial Public Class LocalAuthorityProxy
                                     cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", iModel.LastSyncDateTime)
+                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", iModel.LastSyncDateTime))
                                 End If
                                 Await cmdUpdate.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -171,7 +176,7 @@ Partial Public Class LocalAuthorityProxy
                                     cmdAdd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cmdAdd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    cmdAdd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    cmdAdd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     cmdAdd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", iModel.LastSyncDateTime))
                                 End If
                                 Await cmdAdd.ExecuteNonQueryAsync()
@@ -179,7 +184,7 @@ Partial Public Class LocalAuthorityProxy
                                 lsr.Success = False
                                 lsr.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
                                 lsr.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdAdd)
-                                Exit For
+                                Return lsr
                             End Try
 
                         End If
@@ -189,10 +194,10 @@ Partial Public Class LocalAuthorityProxy
                     lsr.Success = False
                     lsr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                     lsr.ErrorContext.AdditionalInformation = "Connection String : " & dbc.Connection.ConnectionString
+                    Return lsr
                 End Try
                 ' The early returns above leave the transaction uncommitted, so disposing it rolls
-                ' back the whole batch. An insert failure instead exits the loop and reaches this
-                ' commit, which keeps the rows written before it.
+                ' back the whole batch.
                 trn.Commit()
             End Using
         End Using
