@@ -78,7 +78,12 @@ Public Class MarketingListProxy
                 End If
                 Dim List As List(Of String) = MarketingListModel.GetCreateSQLite(UseMasterDatabase)
                 For Each SQLComm In List
-                    LocalDatabase.ExecuteLocalSQL(SQLComm, DBC.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQLComm, DBC.Connection)
+                    If CreateReply.Success = False Then
+                        SRC.Success = False
+                        SRC.ErrorContext = CreateReply.ErrorContext
+                        Return SRC
+                    End If
                 Next
                 ' ReplyObject False tells the caller the table was just created empty. True
                 ' means the table already existed at version 1 and was left untouched.
@@ -221,7 +226,7 @@ Public Class MarketingListProxy
                                                 Comm.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                             Else
                                                 Comm.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                                Comm.Parameters.AddWithValue("@LastSyncDateTime", MarketingListModel.LastSyncDateTime)
+                                                Comm.Parameters.AddWithValue("@LastSyncDateTime", $"{MarketingListModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                             End If
                                             Await Comm.ExecuteNonQueryAsync()
                                         Catch ex As Exception
@@ -243,10 +248,7 @@ Public Class MarketingListProxy
                                                 InsComm.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 InsComm.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                             Else
-                                                ' In the insert path ModifiedDateTime is passed as a
-                                                ' DateTime value, whereas the update path formats it
-                                                ' as text first.
-                                                InsComm.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                                InsComm.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                                 InsComm.Parameters.AddWithValue("@LastSyncDateTime", $"{MarketingListModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                             End If
                                             Await InsComm.ExecuteNonQueryAsync()
@@ -254,7 +256,7 @@ Public Class MarketingListProxy
                                             SRC.Success = False
                                             SRC.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             SRC.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsComm)
-                                            Exit For
+                                            Return SRC
                                         End Try
                                     End If
                                 Next
@@ -265,6 +267,7 @@ Public Class MarketingListProxy
                                 ' connection string rather than a command dump, since no
                                 ' single command can be blamed.
                                 SRC.ErrorContext.AdditionalInformation = $"Connection String : {DBC.Connection.ConnectionString}"
+                                Return SRC
                             End Try
                         End Using
                     End Using
