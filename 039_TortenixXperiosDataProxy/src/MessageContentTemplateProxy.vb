@@ -85,7 +85,12 @@ Public Class MessageContentTemplateProxy
 
                 Dim stmnts = MessageContentTemplateModel.GetCreateSQLite(UseMasterDatabase)
                 For Each cStmnt In stmnts
-                    LocalDatabase.ExecuteLocalSQL(cStmnt, Connection.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(cStmnt, Connection.Connection)
+                    If Not createReply.Success Then
+                        rtn.Success = False
+                        rtn.ErrorContext = createReply.ErrorContext
+                        Return rtn
+                    End If
                 Next
                 ' False tells the caller the table is newly built and holds no rows.
                 rtn.ReplyObject = False
@@ -243,7 +248,7 @@ Public Class MessageContentTemplateProxy
                                         uCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     Else
                                         uCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                        uCmd.Parameters.AddWithValue("@LastSyncDateTime", MessageContentTemplateModel.LastSyncDateTime)
+                                        uCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", MessageContentTemplateModel.LastSyncDateTime))
                                     End If
 
                                     Await uCmd.ExecuteNonQueryAsync
@@ -280,7 +285,7 @@ Public Class MessageContentTemplateProxy
                                         iCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                         iCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     Else
-                                        iCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                        iCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                         iCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", MessageContentTemplateModel.LastSyncDateTime))
                                     End If
 
@@ -290,7 +295,7 @@ Public Class MessageContentTemplateProxy
                                     rtn.Success = False
                                     rtn.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
                                     rtn.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(iCmd)
-                                    Exit For
+                                    Return rtn
                                 End Try
 
                             End If
@@ -301,6 +306,7 @@ Public Class MessageContentTemplateProxy
                         rtn.Success = False
                         rtn.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
                         rtn.ErrorContext.AdditionalInformation = "Connection String : " & Connection.Connection.ConnectionString
+                        Return rtn
                     End Try
 
                     Transaction.Commit()
@@ -601,7 +607,7 @@ Public Class MessageContentTemplateProxy
     End Function
 
     Public Async Function GetMessageContentTemplateModelListByServiceTypeAsync(ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of MessageContentTemplateModel))
-        Dim urlParameters As String = String.Format("ServiceType={0}		", ServiceType)
+        Dim urlParameters As String = String.Format("ServiceType={0}", ServiceType)
         Return Await GetModelListAsync(Of MessageContentTemplateModel)("MessageContentTemplate/GetMessageContentTemplateModelListByServiceType", urlParameters).ConfigureAwait(False)
     End Function
 
