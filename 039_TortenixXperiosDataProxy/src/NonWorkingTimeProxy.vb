@@ -83,7 +83,12 @@ Public Class NonWorkingTimeProxy
                 End If
                 Dim sqlStrings As List(Of String) = NonWorkingTimeModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sqlSTR In sqlStrings
-                    LocalDatabase.ExecuteLocalSQL(sqlSTR, nCon.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(sqlSTR, nCon.Connection)
+                    If Not createReply.Success Then
+                        toRet.Success = False
+                        toRet.ErrorContext = createReply.ErrorContext
+                        Return toRet
+                    End If
                 Next
 
                 toRet.ReplyObject = False
@@ -193,10 +198,9 @@ Public Class NonWorkingTimeProxy
         End If
 
         Using nCon As New DatabaseConnection
-            ' The whole batch runs in one transaction. A failing select or update returns
-            ' inside this Using, so the transaction is disposed uncommitted and the batch is
-            ' rolled back. A failing insert only leaves the loop, so the commit below keeps
-            ' the rows written before it.
+            ' The whole batch runs in one transaction. A failing select, update or insert
+            ' returns inside this Using, so the transaction is disposed uncommitted and the
+            ' batch is rolled back.
             Using nTrans As SqliteTransaction = nCon.Connection.BeginTransaction(True)
 
                 ' The three commands are built once and reused for every model. Their
@@ -253,7 +257,7 @@ Public Class NonWorkingTimeProxy
                                     updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", mdl.LastSyncDateTime)
+                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", mdl.LastSyncDateTime))
                                 End If
                                 Await updateCmd.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -279,7 +283,7 @@ Public Class NonWorkingTimeProxy
                                     insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", mdl.LastSyncDateTime))
                                 End If
                                 Await insertCmd.ExecuteNonQueryAsync
@@ -287,7 +291,7 @@ Public Class NonWorkingTimeProxy
                                 toRet.Success = False
                                 toRet.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 toRet.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCmd)
-                                Exit For
+                                Return toRet
                             End Try
                         End If
                     Next
@@ -295,6 +299,7 @@ Public Class NonWorkingTimeProxy
                     toRet.Success = False
                     toRet.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     toRet.ErrorContext.AdditionalInformation = "Connection String : " & nCon.Connection.ConnectionString
+                    Return toRet
                 End Try
 
                 nTrans.Commit()
@@ -542,22 +547,22 @@ Public Class NonWorkingTimeProxy
         Return reply
     End Function
     Public Async Function GetNonWorkingTimeModelListByAcademicYearAsync(AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of NonWorkingTimeModel))
-        Dim paras As String = String.Format("AcademicYear={0}" & vbTab & vbTab, AcademicYear)
+        Dim paras As String = String.Format("AcademicYear={0}", AcademicYear)
         Dim reply As ServerModelListReplyContext(Of NonWorkingTimeModel) = Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelListByAcademicYear", paras).ConfigureAwait(False)
         Return reply
     End Function
     Public Async Function GetNonWorkingTimeModelListByContactIDAsync(ContactID As Guid) As Task(Of ServerModelListReplyContext(Of NonWorkingTimeModel))
-        Dim paras As String = String.Format("ContactID={0}" & vbTab & vbTab, ContactID)
+        Dim paras As String = String.Format("ContactID={0}", ContactID)
         Dim reply As ServerModelListReplyContext(Of NonWorkingTimeModel) = Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelListByContactID", paras).ConfigureAwait(False)
         Return reply
     End Function
     Public Async Function GetNonWorkingTimeModelListByLeaveTypeAsync(LeaveType As Guid) As Task(Of ServerModelListReplyContext(Of NonWorkingTimeModel))
-        Dim paras As String = String.Format("LeaveType={0}" & vbTab & vbTab, LeaveType)
+        Dim paras As String = String.Format("LeaveType={0}", LeaveType)
         Dim reply As ServerModelListReplyContext(Of NonWorkingTimeModel) = Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelListByLeaveType", paras).ConfigureAwait(False)
         Return reply
     End Function
     Public Async Function GetNonWorkingTimeModelListByServiceTypeAsync(ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of NonWorkingTimeModel))
-        Dim paras As String = String.Format("ServiceType={0}" & vbTab & vbTab, ServiceType)
+        Dim paras As String = String.Format("ServiceType={0}", ServiceType)
         Dim reply As ServerModelListReplyContext(Of NonWorkingTimeModel) = Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelListByServiceType", paras).ConfigureAwait(False)
         Return reply
     End Function
