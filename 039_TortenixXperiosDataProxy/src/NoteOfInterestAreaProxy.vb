@@ -89,7 +89,12 @@ Public Class NoteOfInterestAreaProxy
                 Dim lstSQL As List(Of String) = Models.NoteOfInterestAreaModel.GetCreateSQLite(UseMasterDatabase)
                 For Each strSQL As String In lstSQL
 
-                    LocalDatabase.ExecuteLocalSQL(strSQL, conn.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(strSQL, conn.Connection)
+                    If createReply.Success = False Then
+                        crc.Success = False
+                        crc.ErrorContext = createReply.ErrorContext
+                        Return crc
+                    End If
 
                 Next
 
@@ -245,7 +250,7 @@ Public Class NoteOfInterestAreaProxy
                                             Else
 
                                                 cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", noa.LastSyncDateTime)
+                                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{noa.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 
                                             End If
 
@@ -281,7 +286,7 @@ Public Class NoteOfInterestAreaProxy
 
                                             Else
 
-                                                cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                                cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                                 cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{noa.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 
                                             End If
@@ -291,7 +296,7 @@ Public Class NoteOfInterestAreaProxy
                                             crc.Success = False
                                             crc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             crc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
-                                            Exit For
+                                            Return crc
                                         End Try
 
                                     End If
@@ -309,6 +314,7 @@ Public Class NoteOfInterestAreaProxy
                     crc.Success = False
                     crc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     crc.ErrorContext.AdditionalInformation = "Connection String : " & conn.Connection.ConnectionString
+                    Return crc
                 End Try
 
                 th.Commit()
@@ -599,7 +605,7 @@ Public Class NoteOfInterestAreaProxy
 
         Dim strSQL As String = ""
 
-        strSQL = String.Format("TortenixForm={0}" & vbTab & vbTab, TortenixForm)
+        strSQL = String.Format("TortenixForm={0}", TortenixForm)
         Return Await GetModelListAsync(Of Models.NoteOfInterestAreaModel)($"NoteOfInterestArea/GetNoteOfInterestAreaModelListByTortenixForm", strSQL).ConfigureAwait(False)
 
     End Function
