@@ -72,7 +72,12 @@ Public Class NoteOfInterestProxy
       Dim createSQL As List(Of String) = Models.NoteOfInterestModel.GetCreateSQLite(Me.UseMasterDatabase)
 
       For Each sql In createSQL
-        LocalDatabase.ExecuteLocalSQL(sql, conn.Connection)
+        Dim createReply = LocalDatabase.ExecuteLocalSQL(sql, conn.Connection)
+        If Not createReply.Success Then
+          returnValue.Success = False
+          returnValue.ErrorContext = createReply.ErrorContext
+          Return returnValue
+        End If
       Next
 
       ' False tells the caller the table was just created and is empty, so a full sync is
@@ -197,7 +202,7 @@ Public Class NoteOfInterestProxy
                   UpdateSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                 Else
                   UpdateSQLCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                  UpdateSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", item.LastSyncDateTime)
+                  UpdateSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", item.LastSyncDateTime))
                 End If
 
                 Await UpdateSQLCommand.ExecuteNonQueryAsync()
@@ -233,7 +238,7 @@ Public Class NoteOfInterestProxy
                 returnReply.Success = False
                 returnReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 returnReply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(InsertSQLCommand)
-                Exit For
+                Return returnReply
               End Try
             End If
           Next
@@ -242,6 +247,7 @@ Public Class NoteOfInterestProxy
           returnReply.Success = False
           returnReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
           returnReply.ErrorContext.AdditionalInformation = "Connection String : " & conn.Connection.ConnectionString
+          Return returnReply
         End Try
 
         tn.Commit()
@@ -439,13 +445,13 @@ Public Class NoteOfInterestProxy
   End Function
 
   Public Async Function GetNoteOfInterestModelListByContactIDAsync(ContactID As Guid) As Task(Of ServerModelListReplyContext(Of NoteOfInterestModel))
-    Dim parms = $"ContactID={ContactID}" & vbTab & vbTab
+    Dim parms = $"ContactID={ContactID}"
     Dim FunctionResult = Await Me.GetModelListAsync(Of NoteOfInterestModel)("NoteOfInterest/GetNoteOfInterestModelListByContactID", parms).ConfigureAwait(False)
     Return FunctionResult
   End Function
 
   Public Async Function GetNoteOfInterestModelListByNoteOfInterestAreaAsync(NoteOfInterestArea As Guid) As Task(Of ServerModelListReplyContext(Of NoteOfInterestModel))
-    Dim parms = $"NoteOfInterestArea={NoteOfInterestArea}" & vbTab & vbTab
+    Dim parms = $"NoteOfInterestArea={NoteOfInterestArea}"
     Dim FunctionResult = Await Me.GetModelListAsync(Of NoteOfInterestModel)("NoteOfInterest/GetNoteOfInterestModelListByNoteOfInterestArea", parms).ConfigureAwait(False)
     Return FunctionResult
   End Function
