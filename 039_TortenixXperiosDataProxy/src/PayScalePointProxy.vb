@@ -91,10 +91,13 @@ Public Class PayScalePointProxy
 				End If
 				'Create the table
 				Dim strCreate As List(Of String) = PayScalePointModel.GetCreateSQLite(UseMasterDatabase)
-				' The result of each create statement is not checked, so a failed create still
-				' ends with ReplyObject False.
 				For Each strSql As String In strCreate
-					LocalDatabase.ExecuteLocalSQL(strSql, dbconn.Connection)
+					Dim createResult As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(strSql, dbconn.Connection)
+					If createResult.Success = False Then
+						Result.Success = False
+						Result.ErrorContext = createResult.ErrorContext
+						Return Result
+					End If
 				Next
 				' False here means the table was dropped or created in this call. True at the end
 				' means the stored version matched and the table already existed.
@@ -241,7 +244,7 @@ Public Class PayScalePointProxy
 									cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 								Else
 									cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-									cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", payScalePointModel.LastSyncDateTime)
+									cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", payScalePointModel.LastSyncDateTime))
 								End If
 								Await cmdUpdate.ExecuteNonQueryAsync
 							Catch ex As Exception
@@ -274,7 +277,7 @@ Public Class PayScalePointProxy
 									cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 									cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 								Else
-									cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+									cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 									cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", payScalePointModel.LastSyncDateTime))
 								End If
 
@@ -283,10 +286,7 @@ Public Class PayScalePointProxy
 								Result.Success = False
 								Result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 								Result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
-								' Exit For, unlike the Return paths, falls through to the Commit
-								' below. Rows written before the failing insert stay, and the
-								' remaining models are not processed.
-								Exit For
+								Return Result
 							End Try
 						End If
 					Next
@@ -294,10 +294,9 @@ Public Class PayScalePointProxy
 					Result.Success = False
 					Result.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
 					Result.ErrorContext.AdditionalInformation = "Connection String : " & dbconn.Connection.ConnectionString
+					Return Result
 				End Try
 
-				' Commit also runs after the outer Catch has set Success to False. Callers must
-				' check Success rather than assume nothing was written.
 				SQLTrans.Commit()
 			End Using
 		End Using
@@ -525,7 +524,7 @@ Public Class PayScalePointProxy
 	''' <param name="PayScale">The PayScale to load.</param>
 	''' <returns>Returns the requested PayScalePointModel list.</returns>
 	Public Async Function GetPayScalePointModelListByPayScaleAsync(PayScale As Guid) As Task(Of ServerModelListReplyContext(Of PayScalePointModel))
-		Dim Predicate As String = $"PayScale={PayScale}{vbTab}{vbTab}"
+		Dim Predicate As String = $"PayScale={PayScale}"
 		Return Await GetModelListAsync(Of PayScalePointModel)("PayScalePoint/GetPayScalePointModelListByPayScale", Predicate).ConfigureAwait(False)
 	End Function
 
