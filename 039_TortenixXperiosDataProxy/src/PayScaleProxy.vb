@@ -81,7 +81,12 @@ Public Class PayScaleProxy
                 ' or normal table name.
                 Dim SQLCreateds As List(Of String) = PayScaleModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each SQL In SQLCreateds
-                    LocalDatabase.ExecuteLocalSQL(SQL, connection.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQL, connection.Connection)
+                    If CreateReply.Success = False Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = CreateReply.ErrorContext
+                        Return ReplyContext
+                    End If
                 Next
                 ReplyContext.ReplyObject = False
             End If
@@ -115,9 +120,8 @@ Public Class PayScaleProxy
 
     ''' <summary>
     ''' Writes each model into one transaction, updating the row when its PayScale already exists
-    ''' and inserting it otherwise. A failed check or update returns before Commit, so nothing from
-    ''' the batch is committed. A failed insert stops the loop but still reaches Commit, so rows
-    ''' written before it are kept while Success is False.
+    ''' and inserting it otherwise. A failed check, update or insert returns before Commit, so
+    ''' nothing from the batch is committed.
     ''' </summary>
     Public Async Function UpdatePayScaleListToSyncAsync(RecordInSync As Boolean, PayScaleModels As List(Of PayScaleModel)) As Task(Of ServerReplyContext)
         Dim ReplyContext As New ServerReplyContext()
@@ -208,7 +212,7 @@ Public Class PayScaleProxy
                                 InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                             Else
-                                InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{PayScaleModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                             End If
 
@@ -218,7 +222,7 @@ Public Class PayScaleProxy
                                 ReplyContext.Success = False
                                 ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 ReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCmd)
-                                Exit For
+                                Return ReplyContext
                             End Try
                         Next
                     End Using
