@@ -78,7 +78,12 @@ Partial Public Class PaymentScheduleLineProxy
 
                 'Execute the SQL statements to create the table
                 For Each SQLString As String In SQLStatements
-                    LocalDatabase.ExecuteLocalSQL(SQLString, dbc.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQLString, dbc.Connection)
+                    If Not CreateReply.Success Then
+                        rc.Success = False
+                        rc.ErrorContext = CreateReply.ErrorContext
+                        Return rc
+                    End If
                 Next
 
                 'Set the ReplyObject to indicate an error or a change that requires a refresh
@@ -196,7 +201,7 @@ Partial Public Class PaymentScheduleLineProxy
                                 updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                             Else
                                 updateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                updateCommand.Parameters.AddWithValue("@LastSyncDateTime", Record.LastSyncDateTime)
+                                updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Record.LastSyncDateTime))
                             End If
                             Await updateCommand.ExecuteNonQueryAsync()
                         Else
@@ -221,7 +226,7 @@ Partial Public Class PaymentScheduleLineProxy
                                 insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                             Else
-                                insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                insertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Record.LastSyncDateTime))
                             End If
                             Await insertCommand.ExecuteNonQueryAsync()
@@ -233,6 +238,7 @@ Partial Public Class PaymentScheduleLineProxy
                     ' The connection string is added to the error details so it shows which local
                     ' database file was being used.
                     rc.ErrorContext.AdditionalInformation = "Connection String : " & dbc.Connection.ConnectionString
+                    Return rc
                 End Try
                 'Commit the transaction
                 trans.Commit()
@@ -473,13 +479,13 @@ Partial Public Class PaymentScheduleLineProxy
 
     Public Async Function GetPaymentScheduleLineModelListByPaymentScheduleAsync(PaymentSchedule As Guid) As Task(Of ServerModelListReplyContext(Of Models.PaymentScheduleLineModel))
         'Create a Parameter string to pass in 
-        Dim Params As String = $"PaymentSchedule={PaymentSchedule}{vbTab}{vbTab}"
+        Dim Params As String = $"PaymentSchedule={PaymentSchedule}"
             Return Await GetModelListAsync(Of Models.PaymentScheduleLineModel)("PaymentScheduleLine/GetPaymentScheduleLineModelListByPaymentSchedule", Params).ConfigureAwait(False)
     End Function
 
     Public Async Function GetPaymentScheduleLineModelListByPaymentScheduleScheduleDateStatusNotificationEmailSentDueDateAmountAttemptsAsync(PaymentSchedule As Guid, ScheduleDate As DateTime, Status As String, NotificationEmailSent As Date?, DueDate As DateTime, Amount As Decimal, Attempts As Byte) As Task(Of ServerModelListReplyContext(Of Models.PaymentScheduleLineModel))
         'Create a Parameter string to pass in 
-        Dim Params As String = $"PaymentSchedule={PaymentSchedule}&ScheduleDate={ScheduleDate.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}&Status={Status}&NotificationEmailSent={If(Not NotificationEmailSent.HasValue, "", NotificationEmailSent.Value.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"))}&DueDate={DueDate.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}&Amount={Amount}&Attempts={Attempts}"
+        Dim Params As String = $"PaymentSchedule={PaymentSchedule}&ScheduleDate={ScheduleDate.ToUniversalTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}&Status={Uri.EscapeDataString(If(Status, ""))}&NotificationEmailSent={If(Not NotificationEmailSent.HasValue, "", NotificationEmailSent.Value.ToUniversalTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"))}&DueDate={DueDate.ToUniversalTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}&Amount={Amount}&Attempts={Attempts}"
             Return Await GetModelListAsync(Of Models.PaymentScheduleLineModel)("PaymentScheduleLine/GetPaymentScheduleLineModelListByPaymentScheduleScheduleDateStatusNotificationEmailSentDueDateAmountAttempts", Params).ConfigureAwait(False)
     End Function
 
