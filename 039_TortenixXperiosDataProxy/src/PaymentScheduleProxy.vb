@@ -81,7 +81,12 @@ Public Class PaymentScheduleProxy
 
                 Dim createscript As List(Of String) = Models.PaymentScheduleModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each sql In createscript
-                    LocalDatabase.ExecuteLocalSQL(sql, dbCon.Connection)
+                    Dim createres = LocalDatabase.ExecuteLocalSQL(sql, dbCon.Connection)
+                    If Not createres.Success Then
+                        res.Success = False
+                        res.ErrorContext = createres.ErrorContext
+                        Return res
+                    End If
                 Next
 
                 ' False tells the caller that the table was just created and holds no rows.
@@ -140,19 +145,19 @@ Public Class PaymentScheduleProxy
 
 
     Public Async Function GetPaymentScheduleModelListByAcademicYearTermAsync(ByVal AcademicYearTerm As Guid) As Task(Of ServerModelListReplyContext(Of PaymentScheduleModel))
-        Dim querystring As String = String.Format("AcademicYearTerm={0}" & vbTab & vbTab, AcademicYearTerm)
+        Dim querystring As String = String.Format("AcademicYearTerm={0}", AcademicYearTerm)
 
         Return Await MyBase.GetModelListAsync(Of PaymentScheduleModel)("PaymentSchedule/GetPaymentScheduleModelListByAcademicYearTerm", querystring).ConfigureAwait(False)
     End Function
 
     Public Async Function GetPaymentScheduleModelListByDebtorAsync(ByVal Debtor As Guid) As Task(Of ServerModelListReplyContext(Of PaymentScheduleModel))
-        Dim querystring As String = String.Format("Debtor={0}" & vbTab & vbTab, Debtor)
+        Dim querystring As String = String.Format("Debtor={0}", Debtor)
 
         Return Await MyBase.GetModelListAsync(Of PaymentScheduleModel)("PaymentSchedule/GetPaymentScheduleModelListByDebtor", querystring).ConfigureAwait(False)
     End Function
 
     Public Async Function GetPaymentScheduleModelListByStatusInvoiceTypeCardTransRefDebtorCustomerRefLast4DigitsAsync(ByVal Status As String, ByVal InvoiceType As Byte, ByVal CardTransRef As String, ByVal Debtor As Guid, ByVal CustomerRef As String, ByVal Last4Digits As String) As Task(Of ServerModelListReplyContext(Of PaymentScheduleModel))
-        Dim querystring As String = String.Format("Status={0}&InvoiceType={1}&CardTransRef={2}&Debtor={3}&CustomerRef={4}&Last4Digits={5}", Status, InvoiceType, CardTransRef, Debtor, CustomerRef, Last4Digits)
+        Dim querystring As String = String.Format("Status={0}&InvoiceType={1}&CardTransRef={2}&Debtor={3}&CustomerRef={4}&Last4Digits={5}", Uri.EscapeDataString(If(Status, "")), InvoiceType, Uri.EscapeDataString(If(CardTransRef, "")), Debtor, Uri.EscapeDataString(If(CustomerRef, "")), Uri.EscapeDataString(If(Last4Digits, "")))
 
         Return Await MyBase.GetModelListAsync(Of PaymentScheduleModel)("PaymentSchedule/GetPaymentScheduleModelListByStatusInvoiceTypeCardTransRefDebtorCustomerRefLast4Digits", querystring).ConfigureAwait(False)
     End Function
@@ -334,7 +339,7 @@ Public Class PaymentScheduleProxy
                                     updatePaymentScheduleSql.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     updatePaymentScheduleSql.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    updatePaymentScheduleSql.Parameters.AddWithValue("@LastSyncDateTime", paymentSchedule.LastSyncDateTime)
+                                    updatePaymentScheduleSql.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", paymentSchedule.LastSyncDateTime))
                                 End If
 
                                 Await updatePaymentScheduleSql.ExecuteNonQueryAsync()
@@ -370,7 +375,7 @@ Public Class PaymentScheduleProxy
                                     insertPaymentScheduleSql.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertPaymentScheduleSql.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    insertPaymentScheduleSql.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    insertPaymentScheduleSql.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     insertPaymentScheduleSql.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", paymentSchedule.LastSyncDateTime))
                                 End If
 
@@ -380,7 +385,7 @@ Public Class PaymentScheduleProxy
                                 res.Success = False
                                 res.ErrorContext = GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                 res.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(insertPaymentScheduleSql)
-                                Exit For
+                                Return res
                             End Try
 
                         End If
@@ -391,6 +396,7 @@ Public Class PaymentScheduleProxy
                     res.Success = False
                     res.ErrorContext = GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                     res.ErrorContext.AdditionalInformation = "Connection String : " & dbCon.Connection.ConnectionString
+                    Return res
                 End Try
 
                 transaction.Commit()
@@ -688,13 +694,13 @@ Public Class PaymentScheduleProxy
     End Function
 
     Public Async Function ProcessRefundAsync(ByVal Debtor As Guid, ByVal ZendevioID As Guid, ByVal InvoiceTransID As Guid, ByVal CardTransRef As String, ByVal RefundAmount As Decimal, ByVal Narrative As String, ByVal ParentCardTransaction As Guid, ByVal OrgTransDate As DateTime, ByVal CustomerModel As CustomerModel) As Task(Of ServerModelReplyContext(Of CardTransactionModel))
-        Dim querystring As String = String.Format("DataMgrInstance={0}&Debtor={1}&ZendevioID={2}&InvoiceTransID={3}&CardTransRef={4}&RefundAmount={5}&Narrative={6}&ParentCardTransaction={7}&OrgTransDate={8}", DataMgrInstance, Debtor.ToString, ZendevioID.ToString, InvoiceTransID.ToString, CardTransRef, RefundAmount, Narrative, ParentCardTransaction.ToString, OrgTransDate.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"))
+        Dim querystring As String = String.Format("DataMgrInstance={0}&Debtor={1}&ZendevioID={2}&InvoiceTransID={3}&CardTransRef={4}&RefundAmount={5}&Narrative={6}&ParentCardTransaction={7}&OrgTransDate={8}", DataMgrInstance, Debtor.ToString, ZendevioID.ToString, InvoiceTransID.ToString, Uri.EscapeDataString(If(CardTransRef, "")), RefundAmount, Uri.EscapeDataString(If(Narrative, "")), ParentCardTransaction.ToString, OrgTransDate.ToUniversalTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"))
 
         Return Await MyBase.PostAndGetModelAsync(Of CustomerModel, CardTransactionModel)("PaymentSchedule/ProcessRefund", querystring, CustomerModel)
     End Function
 
     Public Async Function ValidateTransactionAsync(ByVal CardTransRef As String, ByVal CustomerModel As CustomerModel) As Task(Of ServerModelReplyContext(Of CardTransactionModel))
-        Dim querystring As String = String.Format("DataMgrInstance={0}&CardTransRef={1}&DataMgrInstance={2}", DataMgrInstance, CardTransRef, DataMgrInstance)
+        Dim querystring As String = String.Format("DataMgrInstance={0}&CardTransRef={1}&DataMgrInstance={2}", DataMgrInstance, Uri.EscapeDataString(If(CardTransRef, "")), DataMgrInstance)
 
         Return Await MyBase.PostAndGetModelAsync(Of CustomerModel, CardTransactionModel)("PaymentSchedule/ValidateTransaction", querystring, CustomerModel)
     End Function
@@ -728,7 +734,7 @@ Public Class PaymentScheduleProxy
     End Function
 
     Public Async Function GetPaymentScheduleModelListByAcademicYearAsync(ByVal AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of PaymentScheduleModel))
-        Dim querystring As String = String.Format("AcademicYear={0}" & vbTab & vbTab, AcademicYear)
+        Dim querystring As String = String.Format("AcademicYear={0}", AcademicYear)
 
         Return Await MyBase.GetModelListAsync(Of PaymentScheduleModel)("PaymentSchedule/GetPaymentScheduleModelListByAcademicYear", querystring).ConfigureAwait(False)
     End Function
