@@ -108,13 +108,13 @@ Public Class PaymentVehicleProxy
 
     Public Async Function GetPaymentVehicleModelListByAcademicYearAsync(AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of PaymentVehicleModel))
         Const Action As String = "PaymentVehicle/GetPaymentVehicleModelListByAcademicYear"
-        Dim Params As String = String.Format("AcademicYear={0}" & vbTab & vbTab, AcademicYear)
+        Dim Params As String = String.Format("AcademicYear={0}", AcademicYear)
         Return Await Me.GetModelListAsync(Of PaymentVehicleModel)(Action, Params).ConfigureAwait(False)
     End Function
 
     Public Async Function GetPaymentVehicleModelListByPaymentScheduleAsync(PaymentSchedule As Guid) As Task(Of ServerModelListReplyContext(Of PaymentVehicleModel))
         Const Action As String = "PaymentVehicle/GetPaymentVehicleModelListByPaymentSchedule"
-        Dim Params As String = String.Format("PaymentSchedule={0}" & vbTab & vbTab, PaymentSchedule)
+        Dim Params As String = String.Format("PaymentSchedule={0}", PaymentSchedule)
         Return Await Me.GetModelListAsync(Of PaymentVehicleModel)(Action, Params).ConfigureAwait(False)
     End Function
 
