@@ -68,7 +68,12 @@ Public Class PersonaProxy
         ''Create the database
         Dim SQLCreate = PersonaModel.GetCreateSQLite(UseMasterDatabase)
         For Each C In SQLCreate
-          LocalDatabase.ExecuteLocalSQL(C, DB.Connection)
+          Dim CreateReply = LocalDatabase.ExecuteLocalSQL(C, DB.Connection)
+          If CreateReply.Success = False Then
+            Reply.Success = False
+            Reply.ErrorContext = CreateReply.ErrorContext
+            Return Reply
+          End If
         Next
 
         Reply.ReplyObject = False ''' Invalid table version
@@ -154,7 +159,7 @@ Public Class PersonaProxy
                   SQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                 Else
                   SQLUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                  SQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+                  SQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
                 End If
                 Await SQLUpdate.ExecuteNonQueryAsync
               Catch ex As Exception
@@ -176,7 +181,7 @@ Public Class PersonaProxy
                   SQLInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                   SQLInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                 Else
-                  SQLInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                  SQLInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                   SQLInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
                 End If
                 Await SQLInsert.ExecuteNonQueryAsync
@@ -184,7 +189,7 @@ Public Class PersonaProxy
                 Reply.Success = False
                 Reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 Reply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(SQLInsert)
-                Exit For
+                Return Reply
               End Try
             End If
           Next
@@ -192,6 +197,7 @@ Public Class PersonaProxy
           Reply.Success = False
           Reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
           Reply.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
+          Return Reply
         End Try
         Transaction.Commit()
       End Using
