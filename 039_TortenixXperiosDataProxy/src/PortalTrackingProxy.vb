@@ -12,7 +12,7 @@ Public Class PortalTrackingProxy
     ''' previous page was viewed. The reply comes back as a model list.
     ''' </summary>
     Public Overloads Async Function InsertRecordAndUpdatePreviousDurationAsync(ZendevioID As Guid, SessionID As String, PageUrl As String) As Task(Of ServerModelListReplyContext(Of PortalTracking_InsertRecordAndUpdatePreviousDurationModel))
-        Dim Params As String = String.Format("ZendevioID={0}&SessionID={1}&PageUrl={2}", ZendevioID, SessionID, PageUrl)
+        Dim Params As String = String.Format("ZendevioID={0}&SessionID={1}&PageUrl={2}", ZendevioID, Uri.EscapeDataString(If(SessionID, "")), Uri.EscapeDataString(If(PageUrl, "")))
         Dim Reply As ServerModelListReplyContext(Of PortalTracking_InsertRecordAndUpdatePreviousDurationModel) = Await GetModelListAsync(Of PortalTracking_InsertRecordAndUpdatePreviousDurationModel)("PortalTracking/InsertRecordAndUpdatePreviousDuration", Params).ConfigureAwait(False)
         Return Reply
     End Function
@@ -39,7 +39,7 @@ Public Class PortalTrackingProxy
     End Function
 
     Public Overloads Async Function GetPortalTrackingModelListByIPAddressAsync(IPAddress As String) As Task(Of ServerModelListReplyContext(Of PortalTrackingModel))
-        Dim Params As String = String.Format("IPAddress={0}", IPAddress)
+        Dim Params As String = String.Format("IPAddress={0}", Uri.EscapeDataString(If(IPAddress, "")))
         Dim Reply As ServerModelListReplyContext(Of PortalTrackingModel) = Await GetModelListAsync(Of PortalTrackingModel)("PortalTracking/GetPortalTrackingModelListByIPAddress", Params).ConfigureAwait(False)
         Return Reply
     End Function
