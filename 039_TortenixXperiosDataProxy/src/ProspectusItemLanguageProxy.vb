@@ -86,7 +86,12 @@ Public Class ProspectusItemLanguageProxy
 
                 ' The create statements run in list order on the same connection.
                 For Each sql As String In tblSql
-                    LocalDatabase.ExecuteLocalSQL(sql, dbC.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, dbC.Connection)
+                    If Not createReply.Success Then
+                        ret.Success = False
+                        ret.ErrorContext = createReply.ErrorContext
+                        Return ret
+                    End If
                 Next
 
                 ret.ReplyObject = False
@@ -247,7 +252,7 @@ Public Class ProspectusItemLanguageProxy
 
                                                 updateCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ssfff}")
 
-                                                updateCmd.Parameters.AddWithValue("@LastSyncDateTime", c.LastSyncDateTime)
+                                                updateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{c.LastSyncDateTime:yyyy-MM-dd HH:mm:ssfff}")
 
                                             End If
 
@@ -288,7 +293,7 @@ Public Class ProspectusItemLanguageProxy
 
                                             Else
 
-                                                insertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                                insertCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ssfff}")
 
                                                 insertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{c.LastSyncDateTime:yyyy-MM-dd HH:mm:ssfff}")
 
@@ -303,10 +308,9 @@ Public Class ProspectusItemLanguageProxy
 
                                             ret.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCmd)
 
-                                            ' Exit For is used here instead of Return, so the
-                                            ' commit below still runs and rows written earlier in
-                                            ' this list are kept.
-                                            Exit For
+                                            ' Returning before the commit rolls back the rows
+                                            ' written earlier in this list.
+                                            Return ret
 
                                         End Try
 
@@ -316,12 +320,13 @@ Public Class ProspectusItemLanguageProxy
 
                             Catch ex As Exception
 
-                                ' Control falls through to the commit below, so rows written
-                                ' before the exception are kept.
+                                ' Returning before the commit rolls back the rows written
+                                ' before the exception.
                                 ret.Success = False
                                 ret.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 
                                 ret.ErrorContext.AdditionalInformation = $"Connection String : {dbC.Connection.ConnectionString}"
+                                Return ret
 
                             End Try
 
@@ -644,7 +649,7 @@ Public Class ProspectusItemLanguageProxy
     Public Async Function GetProspectusItemLanguageModelListByLanguageAsync(Language As Guid) _
                                 As Task(Of ServerModelListReplyContext(Of ProspectusItemLanguageModel))
 
-        Dim parameters As String = $"Language={Language}" & vbTab & vbTab
+        Dim parameters As String = $"Language={Language}"
         Return Await GetModelListAsync(Of ProspectusItemLanguageModel) _
                             ("ProspectusItemLanguage/GetProspectusItemLanguageModelListByLanguage", parameters).ConfigureAwait(False)
 
@@ -652,7 +657,7 @@ Public Class ProspectusItemLanguageProxy
     Public Async Function GetProspectusItemLanguageModelListByProspectusItemAsync(ProspectusItem As Guid) _
                                 As Task(Of ServerModelListReplyContext(Of ProspectusItemLanguageModel))
 
-        Dim parameters As String = $"ProspectusItem={ProspectusItem}" & vbTab & vbTab
+        Dim parameters As String = $"ProspectusItem={ProspectusItem}"
         Return Await GetModelListAsync(Of ProspectusItemLanguageModel) _
                             ("ProspectusItemLanguage/GetProspectusItemLanguageModelListByProspectusItem", parameters).ConfigureAwait(False)
 
