@@ -19,7 +19,7 @@ Partial Public Class ProspectusItemProxy
 
         ' The Guid interpolates in its default hyphenated 36-character form inside quotes, so the
         ' filter compares it as text.
-        Return Await ProspectusItemLookupAsync($"{tableName}.VATCode = '{VATCode}'")
+        Return Await ProspectusItemLookupAsync($"{tableName}.VATCode = '{VATCode}'").ConfigureAwait(False)
 
 
     End Function
@@ -29,7 +29,7 @@ Partial Public Class ProspectusItemProxy
 
 
         ' A Nothing LanguageCode becomes an empty value here.
-        Dim criteria = $"VenueID={VenueID}&LanguageCode={LanguageCode}"
+        Dim criteria = $"VenueID={VenueID}&LanguageCode={Uri.EscapeDataString(If(LanguageCode, ""))}"
 
 
         Return Await GetModelListAsync(Of ProspectusItem_SelectByVenueModel)("ProspectusItem/SelectByVenue", criteria).ConfigureAwait(False)
@@ -53,7 +53,7 @@ Partial Public Class ProspectusItemProxy
 
         ' A Nothing LikeTown or LikeName interpolates as an empty string, so its key is still
         ' sent, with no value.
-        Dim criteria = $"LikeTown={LikeTown}&LikeName={LikeName}&ServiceType={ServiceType}"
+        Dim criteria = $"LikeTown={Uri.EscapeDataString(If(LikeTown, ""))}&LikeName={Uri.EscapeDataString(If(LikeName, ""))}&ServiceType={ServiceType}"
 
 
         Return Await GetModelListAsync(Of ProspectusItem_SelectParticipatingSchoolsModel)("ProspectusItem/SelectParticipatingSchools", criteria).ConfigureAwait(False)
