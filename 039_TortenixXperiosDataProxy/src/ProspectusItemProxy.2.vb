@@ -10,7 +10,7 @@ Partial Public Class ProspectusItemProxy : Inherits TortenixBaseProxy
                     As Task(Of ServerModelListReplyContext(Of Tortenix.Xperios.Models.ProspectusItemModel))
 
         Dim SearchString As String =
-            $"Activity={Activity}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}{vbTab}{vbTab}"
+            $"Activity={Activity}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}"
         ' ConfigureAwait(False) means code after the await may not run on the caller's
         ' context, so nothing here may touch UI state.
         Return Await Me.GetModelListAsync(Of ProspectusItemModel)("ProspectusItem/GetProspectusItemModelListByActivity", SearchString).ConfigureAwait(False)
@@ -22,10 +22,9 @@ Partial Public Class ProspectusItemProxy : Inherits TortenixBaseProxy
                                       ProspectusItemDependantsMask As Integer) _
                     As Task(Of ServerModelListReplyContext(Of Tortenix.Xperios.Models.ProspectusItemModel))
 
-        ' Same shape as the Activity search, with the ActivityPlan key and the same two
-        ' trailing tabs.
+        ' Same shape as the Activity search, with the ActivityPlan key.
         Dim SearchString As String =
-            $"ActivityPlan={ActivityPlan}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}{vbTab}{vbTab}"
+            $"ActivityPlan={ActivityPlan}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}"
         ' The route must stay paired with the ActivityPlan key built above.
         Return Await Me.GetModelListAsync(Of ProspectusItemModel)("ProspectusItem/GetProspectusItemModelListByActivityPlan", SearchString).ConfigureAwait(False)
     End Function
@@ -38,7 +37,7 @@ Partial Public Class ProspectusItemProxy : Inherits TortenixBaseProxy
 
         ' Each rate search differs only in its key and route; keep the two in step.
         Dim SearchString As String =
-            $"ActivityRate1={ActivityRate1}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}{vbTab}{vbTab}"
+            $"ActivityRate1={ActivityRate1}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}"
         Return Await Me.GetModelListAsync(Of ProspectusItemModel)("ProspectusItem/GetProspectusItemModelListByActivityRate1", SearchString).ConfigureAwait(False)
     End Function
 
@@ -50,7 +49,7 @@ Partial Public Class ProspectusItemProxy : Inherits TortenixBaseProxy
 
         ' The key's digit must match the route's digit below.
         Dim SearchString As String =
-            $"ActivityRate2={ActivityRate2}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}{vbTab}{vbTab}"
+            $"ActivityRate2={ActivityRate2}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}"
         Return Await Me.GetModelListAsync(Of ProspectusItemModel)("ProspectusItem/GetProspectusItemModelListByActivityRate2", SearchString).ConfigureAwait(False)
     End Function
 
@@ -62,7 +61,7 @@ Partial Public Class ProspectusItemProxy : Inherits TortenixBaseProxy
 
         ' An empty Guid is still sent as a value of zeros.
         Dim SearchString As String =
-            $"ActivityRate3={ActivityRate3}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}{vbTab}{vbTab}"
+            $"ActivityRate3={ActivityRate3}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}"
         Return Await Me.GetModelListAsync(Of ProspectusItemModel)("ProspectusItem/GetProspectusItemModelListByActivityRate3", SearchString).ConfigureAwait(False)
     End Function
 
@@ -75,7 +74,7 @@ Partial Public Class ProspectusItemProxy : Inherits TortenixBaseProxy
         ' The mask is passed through unchecked, so any Integer, including a negative one, is
         ' sent.
         Dim SearchString As String =
-            $"ActivityRate4={ActivityRate4}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}{vbTab}{vbTab}"
+            $"ActivityRate4={ActivityRate4}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}"
         Return Await Me.GetModelListAsync(Of ProspectusItemModel)("ProspectusItem/GetProspectusItemModelListByActivityRate4", SearchString).ConfigureAwait(False)
     End Function
 
