@@ -13,11 +13,9 @@ Partial Public Class ProspectusItemProxy
                                                                VenueID As Guid,
                                                                ProspectusItemDependantsMask As Integer
                                                            ) As Task(Of ServerModelListReplyContext(Of ProspectusItemModel))
-        ' Every mask-based body here ends in two tab characters after the mask. The
-        ' school-prospectus body does not, so keep or drop them to match the endpoint being
-        ' called. A Guid here takes its default form of 32 hex digits in five hyphen-separated
+        ' A Guid here takes its default form of 32 hex digits in five hyphen-separated
         ' groups, which needs no form escaping.
-        Dim PostContent As String = $"VenueID={VenueID}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}{vbTab}{vbTab}"
+        Dim PostContent As String = $"VenueID={VenueID}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}"
         ' ConfigureAwait(False) lets the rest of this method run without returning to the caller's
         ' synchronisation context.
         Return Await Me.GetModelListAsync(Of ProspectusItemModel)(
@@ -30,9 +28,8 @@ Partial Public Class ProspectusItemProxy
                                                                AdditionalInformationForm As Guid,
                                                                ProspectusItemDependantsMask As Integer
                                                            ) As Task(Of ServerModelListReplyContext(Of ProspectusItemModel))
-        ' The body layout matches the venue lookup, including the trailing tabs, with only the key
-        ' name changed.
-        Dim PostContent As String = $"AdditionalInformationForm={AdditionalInformationForm}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}{vbTab}{vbTab}"
+        ' The body layout matches the venue lookup, with only the key name changed.
+        Dim PostContent As String = $"AdditionalInformationForm={AdditionalInformationForm}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}"
         Return Await Me.GetModelListAsync(Of ProspectusItemModel)(
                                     "ProspectusItem/GetProspectusItemModelListByAdditionalInformationForm",
                                     PostContent
@@ -40,14 +37,14 @@ Partial Public Class ProspectusItemProxy
     End Function
     ''' <summary>
     ''' This lookup returns ProspectusItem_SelectBySchoolProspectusModel rather than
-    ''' ProspectusItemModel, takes no dependants mask, and sends no trailing tabs.
+    ''' ProspectusItemModel and takes no dependants mask.
     ''' </summary>
     Public Async Function SelectBySchoolProspectusAsync(
                                                           ProspectusSchoolPurchase As Guid,
                                                           LanguageCode As String
                                                           ) As Task(Of ServerModelListReplyContext(Of ProspectusItem_SelectBySchoolProspectusModel))
         ' LanguageCode is inserted as given, with no escaping.
-        Dim PostContent As String = $"ProspectusSchoolPurchase={ProspectusSchoolPurchase}&LanguageCode={LanguageCode}"
+        Dim PostContent As String = $"ProspectusSchoolPurchase={ProspectusSchoolPurchase}&LanguageCode={Uri.EscapeDataString(If(LanguageCode, ""))}"
         Return Await Me.GetModelListAsync(Of ProspectusItem_SelectBySchoolProspectusModel)(
                                     "ProspectusItem/SelectBySchoolProspectus",
                                     PostContent
@@ -59,7 +56,7 @@ Partial Public Class ProspectusItemProxy
                                                                ProspectusItemDependantsMask As Integer
                                                            ) As Task(Of ServerModelListReplyContext(Of ProspectusItemModel))
         ' The body layout matches the venue lookup, keyed by HireInformationForm.
-        Dim PostContent As String = $"HireInformationForm={HireInformationForm}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}{vbTab}{vbTab}"
+        Dim PostContent As String = $"HireInformationForm={HireInformationForm}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}"
         Return Await Me.GetModelListAsync(Of ProspectusItemModel)(
                                     "ProspectusItem/GetProspectusItemModelListByHireInformationForm",
                                     PostContent
@@ -72,7 +69,7 @@ Partial Public Class ProspectusItemProxy
                                                                ProspectusItemDependantsMask As Integer
                                                            ) As Task(Of ServerModelListReplyContext(Of ProspectusItemModel))
         ' The body layout matches the venue lookup, keyed by Prospectus.
-        Dim PostContent As String = $"Prospectus={Prospectus}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}{vbTab}{vbTab}"
+        Dim PostContent As String = $"Prospectus={Prospectus}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}"
         Return Await Me.GetModelListAsync(Of ProspectusItemModel)(
                                     "ProspectusItem/GetProspectusItemModelListByProspectus",
                                     PostContent
@@ -84,7 +81,7 @@ Partial Public Class ProspectusItemProxy
                                                                ProspectusItemDependantsMask As Integer
                                                            ) As Task(Of ServerModelListReplyContext(Of ProspectusItemModel))
         ' The body layout matches the venue lookup, keyed by ResourceGroup.
-        Dim PostContent As String = $"ResourceGroup={ResourceGroup}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}{vbTab}{vbTab}"
+        Dim PostContent As String = $"ResourceGroup={ResourceGroup}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}"
         Return Await Me.GetModelListAsync(Of ProspectusItemModel)(
                                     "ProspectusItem/GetProspectusItemModelListByResourceGroup",
                                     PostContent
