@@ -6,18 +6,18 @@ Partial Public Class ProspectusItemProxy
     Inherits TortenixBaseProxy
 
     Public Async Function GetProspectusItemModelListByTeacherIDAsync(TeacherID As Guid, ProspectusItemDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ProspectusItemModel))
-        Return Await GetModelListAsync(Of ProspectusItemModel)("ProspectusItem/GetProspectusItemModelListByTeacherID", String.Format("TeacherID={0}&ProspectusItemDependantsMask={1}" & vbTab & vbTab, TeacherID, ProspectusItemDependantsMask)).ConfigureAwait(False)
+        Return Await GetModelListAsync(Of ProspectusItemModel)("ProspectusItem/GetProspectusItemModelListByTeacherID", String.Format("TeacherID={0}&ProspectusItemDependantsMask={1}", TeacherID, ProspectusItemDependantsMask)).ConfigureAwait(False)
     End Function
 
     Public Async Function GetProspectusItemModelListByVATCodeAsync(VATCode As Guid, ProspectusItemDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ProspectusItemModel))
-        Return Await GetModelListAsync(Of ProspectusItemModel)("ProspectusItem/GetProspectusItemModelListByVATCode", String.Format("VATCode={0}&ProspectusItemDependantsMask={1}" & vbTab & vbTab, VATCode, ProspectusItemDependantsMask)).ConfigureAwait(False)
+        Return Await GetModelListAsync(Of ProspectusItemModel)("ProspectusItem/GetProspectusItemModelListByVATCode", String.Format("VATCode={0}&ProspectusItemDependantsMask={1}", VATCode, ProspectusItemDependantsMask)).ConfigureAwait(False)
     End Function
 
     ''' <summary>
     ''' 根据服务类型查询项目
     ''' </summary>
     Public Async Function GetProspectusItemModelListByServiceTypeAsync(ServiceType As Guid, ProspectusItemDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ProspectusItemModel))
-        Return Await GetModelListAsync(Of ProspectusItemModel)("ProspectusItem/GetProspectusItemModelListByServiceType", String.Format("ServiceType={0}&ProspectusItemDependantsMask={1}" & vbTab & vbTab, ServiceType, ProspectusItemDependantsMask)).ConfigureAwait(False)
+        Return Await GetModelListAsync(Of ProspectusItemModel)("ProspectusItem/GetProspectusItemModelListByServiceType", String.Format("ServiceType={0}&ProspectusItemDependantsMask={1}", ServiceType, ProspectusItemDependantsMask)).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateProspectusItemModelAsync(ProspectusItemModel As ProspectusItemModel) As Task(Of ServerReplyContext)
