@@ -10,7 +10,7 @@ Partial Public Class ProspectusItemProxy
                 Task(Of ServerModelListReplyContext(Of ProspectusItem_SelectByServiceTypeVenueModel))
 
         ' Guids interpolate as hyphenated "D" strings; LanguageCode is inserted exactly as passed.
-        Dim ParamString = $"VenueID={VenueID}&ServiceType={ServiceType}&LanguageCode={LanguageCode}"
+        Dim ParamString = $"VenueID={VenueID}&ServiceType={ServiceType}&LanguageCode={Uri.EscapeDataString(If(LanguageCode, ""))}"
 
         Return Await GetModelListAsync(Of ProspectusItem_SelectByServiceTypeVenueModel)("ProspectusItem/SelectByServiceTypeVenue", ParamString).ConfigureAwait(False)
 
@@ -26,7 +26,7 @@ Partial Public Class ProspectusItemProxy
 
         ' Wraps the single item in a one-element list so single and batch sync updates share one
         ' server call.
-        Return Await UpdateProspectusItemListToSyncAsync(RecordInSync, New List(Of ProspectusItemModel)({ProspectusItemModel}))
+        Return Await UpdateProspectusItemListToSyncAsync(RecordInSync, New List(Of ProspectusItemModel)({ProspectusItemModel})).ConfigureAwait(False)
 
     End Function
 
