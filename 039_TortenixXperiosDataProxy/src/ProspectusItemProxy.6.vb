@@ -161,7 +161,7 @@ Partial Public Class ProspectusItemProxy
                                     SQLiteCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ssfff}", DateTime.Now))
                                 Else
                                     SQLiteCommandUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ssfff}", DateTime.Now))
-                                    SQLiteCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", ModelRecord.LastSyncDateTime)
+                                    SQLiteCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ssfff}", ModelRecord.LastSyncDateTime))
                                 End If
                                 Await SQLiteCommandUpdate.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -219,7 +219,7 @@ Partial Public Class ProspectusItemProxy
                                     SQLiteCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     SQLiteCommandInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ssfff}", DateTime.Now))
                                 Else
-                                    SQLiteCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    SQLiteCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ssfff}", DateTime.Now))
                                     SQLiteCommandInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ssfff}", ModelRecord.LastSyncDateTime))
                                 End If
 
@@ -228,7 +228,7 @@ Partial Public Class ProspectusItemProxy
                                 Response.Success = False
                                 Response.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString())
                                 Response.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLiteCommandInsert)
-                                Exit For
+                                Return Response
                             End Try
 
                         End If
@@ -241,11 +241,11 @@ Partial Public Class ProspectusItemProxy
                     ' No single command is at fault here, so the database file location is
                     ' recorded instead.
                     Response.ErrorContext.AdditionalInformation = "Data Source : " & DatabaseConnection.Connection.DataSource
+                    Return Response
                 End Try
 
-                ' Control reaches here when the loop finishes, when an insert fails, or when
-                ' the outer catch has run. The lookup and update failure paths return earlier
-                ' and never reach this Commit.
+                ' Control reaches here only when the loop finishes. Every failure path returns
+                ' earlier and never reaches this Commit.
                 SQLiteTransaction.Commit()
 
             End Using
