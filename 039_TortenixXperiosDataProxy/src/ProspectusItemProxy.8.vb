@@ -39,7 +39,7 @@ Partial Public Class ProspectusItemProxy
     Public Async Function SelectByVenueAndServiceTypeAsync(VenueID As Guid, ServiceType As Guid, LanguageCode As String) As Task(Of ServerModelListReplyContext(Of ProspectusItem_SelectByVenueAndServiceTypeModel))
         ' The Guids take their default hyphenated form, and LanguageCode goes into the query
         ' string exactly as given.
-        Dim qs = $"VenueID={VenueID}&ServiceType={ServiceType}&LanguageCode={LanguageCode}"
+        Dim qs = $"VenueID={VenueID}&ServiceType={ServiceType}&LanguageCode={Uri.EscapeDataString(If(LanguageCode, ""))}"
         ' ConfigureAwait(False) lets the rest of this method run off the caller's
         ' synchronization context, unlike the lookups in this class.
         Return Await GetModelListAsync(Of ProspectusItem_SelectByVenueAndServiceTypeModel)("ProspectusItem/SelectByVenueAndServiceType", qs).ConfigureAwait(False)
