@@ -53,7 +53,12 @@ Partial Public Class ProspectusItemProxy
 				' table that was just dropped.
 				Dim createtable As List(Of String) = ProspectusItemModel.GetCreateSQLite(UseMasterDatabase)
 				For Each sql In createtable
-					LocalDatabase.ExecuteLocalSQL(sql, db.Connection)
+					Dim createres = LocalDatabase.ExecuteLocalSQL(sql, db.Connection)
+					If Not createres.Success Then
+						retval.Success = False
+						retval.ErrorContext = createres.ErrorContext 'NOTLOGGED
+						Return retval
+					End If
 				Next
 				' Reaching this point means the table is new and empty.
 				retval.ReplyObject = False
@@ -173,7 +178,7 @@ Partial Public Class ProspectusItemProxy
 		", UseMasterDatabase)
 	End Function
 	Public Async Function SelectByResourcePurchaseServiceTypeAsync(LanguageCode As String, AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of ProspectusItem_SelectByResourcePurchaseServiceTypeModel))
-		Dim querystring As String = $"LanguageCode={LanguageCode}&AcademicYear={AcademicYear}"
+		Dim querystring As String = $"LanguageCode={Uri.EscapeDataString(If(LanguageCode, ""))}&AcademicYear={AcademicYear}"
 		Dim retval = Await GetModelListAsync(Of ProspectusItem_SelectByResourcePurchaseServiceTypeModel)("ProspectusItem/SelectByResourcePurchaseServiceType", querystring).ConfigureAwait(False)
 		Return retval
 	End Function
