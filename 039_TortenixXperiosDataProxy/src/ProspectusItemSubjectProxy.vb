@@ -80,7 +80,12 @@ Public Class ProspectusItemSubjectProxy
                 ' table name matches TableName.
                 Dim CreateSQL As List(Of String) = Tortenix.Xperios.Models.ProspectusItemSubjectModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each SQL As String In CreateSQL
-                    LocalDatabase.ExecuteLocalSQL(SQL, dbc.Connection)
+                    Dim CreateRC As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQL, dbc.Connection)
+                    If Not CreateRC.Success Then
+                        rc.Success = False
+                        rc.ErrorContext = CreateRC.ErrorContext
+                        Return rc
+                    End If
                 Next
                 ' False tells the caller the table was rebuilt rather than kept.
                 rc.ReplyObject = False
@@ -204,7 +209,7 @@ Public Class ProspectusItemSubjectProxy
                                         UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     Else
                                         UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                        UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", pism.LastSyncDateTime)
+                                        UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", pism.LastSyncDateTime))
                                     End If
                                     Await UpdateCmd.ExecuteNonQueryAsync
                                 Catch ex As Exception
@@ -226,7 +231,7 @@ Public Class ProspectusItemSubjectProxy
                                         InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                         InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     Else
-                                        InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                        InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                         InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", pism.LastSyncDateTime))
                                     End If
                                     Await InsertCmd.ExecuteNonQueryAsync
@@ -234,7 +239,7 @@ Public Class ProspectusItemSubjectProxy
                                     rc.Success = False
                                     rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                     rc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCmd)
-                                    Exit For
+                                    Return rc
                                 End Try
                             End If
                         Next
@@ -242,6 +247,7 @@ Public Class ProspectusItemSubjectProxy
                         rc.Success = False
                         rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                         rc.ErrorContext.AdditionalInformation = "Connection String : " & dbc.Connection.ConnectionString
+                        Return rc
                     End Try
                     tr.Commit()
                 End Using
@@ -488,7 +494,7 @@ Public Class ProspectusItemSubjectProxy
 #Region "GetProspectusItemSubjectModelListByProspectusItem"
 
     Public Async Function GetProspectusItemSubjectModelListByProspectusItemAsync(ByVal ProspectusItem As Guid) As Task(Of ServerModelListReplyContext(Of Tortenix.Xperios.Models.ProspectusItemSubjectModel))
-        Dim postString As String = String.Format("ProspectusItem={0}" & vbTab & vbTab, ProspectusItem)
+        Dim postString As String = String.Format("ProspectusItem={0}", ProspectusItem)
         Return Await Me.GetModelListAsync(Of Tortenix.Xperios.Models.ProspectusItemSubjectModel)("ProspectusItemSubject/GetProspectusItemSubjectModelListByProspectusItem", postString).ConfigureAwait(False)
     End Function
 
@@ -497,7 +503,7 @@ Public Class ProspectusItemSubjectProxy
 #Region "GetProspectusItemSubjectModelListBySubject"
 
     Public Async Function GetProspectusItemSubjectModelListBySubjectAsync(ByVal Subject As Guid) As Task(Of ServerModelListReplyContext(Of Tortenix.Xperios.Models.ProspectusItemSubjectModel))
-        Dim postString As String = String.Format("Subject={0}" & vbTab & vbTab, Subject)
+        Dim postString As String = String.Format("Subject={0}", Subject)
         Return Await Me.GetModelListAsync(Of Tortenix.Xperios.Models.ProspectusItemSubjectModel)("ProspectusItemSubject/GetProspectusItemSubjectModelListBySubject", postString).ConfigureAwait(False)
     End Function
 
