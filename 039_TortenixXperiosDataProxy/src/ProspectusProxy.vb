@@ -79,7 +79,12 @@ Public Class ProspectusProxy
 				'Create Table
 				Dim lstSyncCreateSQL As List(Of String) = ProspectusModel.GetCreateSQLite(Me.UseMasterDatabase)
 				For Each strSQL As String In lstSyncCreateSQL
-					LocalDatabase.ExecuteLocalSQL(strSQL, config.Connection)
+					Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(strSQL, config.Connection)
+					If Not createReply.Success Then
+						rpyCheck.Success = False
+						rpyCheck.ErrorContext = createReply.ErrorContext
+						Return rpyCheck
+					End If
 				Next
 
 				rpyCheck.ReplyObject = False
@@ -138,7 +143,7 @@ Public Class ProspectusProxy
 	Public Async Function SelectByPartnerAttributesAsync(ServiceType As Guid, BusinessType As Guid, SchoolType As Guid, SchoolCategory As Guid, LanguageCode As String) As Task(Of ServerModelListReplyContext(Of Prospectus_SelectByPartnerAttributesModel))
 
 		'Create Request String
-		Dim strRequestString As String = $"ServiceType={ServiceType}&BusinessType={BusinessType}&SchoolType={SchoolType}&SchoolCategory={SchoolCategory}&LanguageCode={LanguageCode}"
+		Dim strRequestString As String = $"ServiceType={ServiceType}&BusinessType={BusinessType}&SchoolType={SchoolType}&SchoolCategory={SchoolCategory}&LanguageCode={Uri.EscapeDataString(If(LanguageCode, ""))}"
 		' ConfigureAwait(False) resumes off the caller's context, so nothing after the await
 		' may rely on the UI thread.
 		Return Await GetModelListAsync(Of Prospectus_SelectByPartnerAttributesModel)("Prospectus/SelectByPartnerAttributes", strRequestString).ConfigureAwait(False)
@@ -151,7 +156,7 @@ Public Class ProspectusProxy
 	Public Async Function GetProspectusModelListBySchoolTypeAsync(SchoolType As Guid) As Task(Of ServerModelListReplyContext(Of ProspectusModel))
 
 		'Create Request String
-		Dim strRequestString As String = $"SchoolType={SchoolType}		"
+		Dim strRequestString As String = $"SchoolType={SchoolType}"
 		Return Await GetModelListAsync(Of ProspectusModel)("Prospectus/GetProspectusModelListBySchoolType", strRequestString).ConfigureAwait(False)
 
 	End Function
@@ -272,7 +277,7 @@ Public Class ProspectusProxy
 									sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
 								Else
 									sqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-									sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", Prospectus.LastSyncDateTime)
+									sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Prospectus.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 								End If
 								Await sqlUpdate.ExecuteNonQueryAsync
 							Catch ex As Exception
@@ -295,7 +300,7 @@ Public Class ProspectusProxy
 									sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 									sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
 								Else
-									sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+									sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
 									sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{Prospectus.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 								End If
 								Await sqlInsert.ExecuteNonQueryAsync
@@ -303,7 +308,7 @@ Public Class ProspectusProxy
 								rpyResp.Success = False
 								rpyResp.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
 								rpyResp.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlInsert)
-								Exit For
+								Return rpyResp
 							End Try
 						End If
 					Next
@@ -311,6 +316,7 @@ Public Class ProspectusProxy
 					rpyResp.Success = False
 					rpyResp.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
 					rpyResp.ErrorContext.AdditionalInformation = "Connection String : " & Srv.Connection.ConnectionString
+					Return rpyResp
 				End Try
 				SqlTrans.Commit()
 			End Using
@@ -424,7 +430,7 @@ Public Class ProspectusProxy
 	Public Async Function SelectInappropriateServiceRequestsAsync(VenueID As Guid, LanguageCode As String) As Task(Of ServerModelListReplyContext(Of Prospectus_SelectInappropriateServiceRequestsModel))
 
 		'Create Request String
-		Dim strRequestString As String = $"VenueID={VenueID}&LanguageCode={LanguageCode}"
+		Dim strRequestString As String = $"VenueID={VenueID}&LanguageCode={Uri.EscapeDataString(If(LanguageCode, ""))}"
 		Return Await GetModelListAsync(Of Prospectus_SelectInappropriateServiceRequestsModel)("Prospectus/SelectInappropriateServiceRequests", strRequestString).ConfigureAwait(False)
 
 	End Function
@@ -565,7 +571,7 @@ Public Class ProspectusProxy
 	Public Async Function GetProspectusModelListByBusinessTypeAsync(BusinessType As Guid) As Task(Of ServerModelListReplyContext(Of ProspectusModel))
 
 		'Create Request String
-		Dim strRequestString As String = $"BusinessType={BusinessType}		"
+		Dim strRequestString As String = $"BusinessType={BusinessType}"
 		Return Await GetModelListAsync(Of ProspectusModel)("Prospectus/GetProspectusModelListByBusinessType", strRequestString).ConfigureAwait(False)
 
 	End Function
@@ -576,7 +582,7 @@ Public Class ProspectusProxy
 	Public Async Function GetProspectusModelListBySchoolCategoryAsync(SchoolCategory As Guid) As Task(Of ServerModelListReplyContext(Of ProspectusModel))
 
 		'Create Request String
-		Dim strRequestString As String = $"SchoolCategory={SchoolCategory}		"
+		Dim strRequestString As String = $"SchoolCategory={SchoolCategory}"
 		Return Await GetModelListAsync(Of ProspectusModel)("Prospectus/GetProspectusModelListBySchoolCategory", strRequestString).ConfigureAwait(False)
 
 	End Function
