@@ -24,14 +24,14 @@ Partial Public Class TeacherProxy
 	''' service unchanged.
 	''' </summary>
 	Public Async Function GetTeacherModelListByJobRoleAsync(JobRole As Guid, TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
-		Dim QueryString As String = $"JobRole={JobRole}&TeacherDependantsMask={TeacherDependantsMask}		"
+		Dim QueryString As String = $"JobRole={JobRole}&TeacherDependantsMask={TeacherDependantsMask}"
 
 		Dim Result As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByJobRole", QueryString).ConfigureAwait(False)
 		Return Result
 	End Function
 
 	Public Async Function GetTeacherModelListByPayReferenceAsync(PayReference As String, TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
-		Dim QueryString As String = $"PayReference={PayReference}&TeacherDependantsMask={TeacherDependantsMask}"
+		Dim QueryString As String = $"PayReference={Uri.EscapeDataString(If(PayReference, ""))}&TeacherDependantsMask={TeacherDependantsMask}"
 
 		Dim Result As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByPayReference", QueryString).ConfigureAwait(False)
 		Return Result
@@ -41,21 +41,21 @@ Partial Public Class TeacherProxy
 	''' ContactID goes with the name so the search covers that one contact.
 	''' </summary>
 	Public Async Function GetTeacherModelListByContactNameContactIDAsync(ContactName As String, ContactID As Guid, TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
-		Dim QueryString As String = $"ContactName={ContactName}&ContactID={ContactID}&TeacherDependantsMask={TeacherDependantsMask}"
+		Dim QueryString As String = $"ContactName={Uri.EscapeDataString(If(ContactName, ""))}&ContactID={ContactID}&TeacherDependantsMask={TeacherDependantsMask}"
 
 		Dim Result As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByContactNameContactID", QueryString).ConfigureAwait(False)
 		Return Result
 	End Function
 
 	Public Async Function GetTeacherModelListByLastNameContactIDAsync(LastName As String, ContactID As Guid, TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
-		Dim QueryString As String = $"LastName={LastName}&ContactID={ContactID}&TeacherDependantsMask={TeacherDependantsMask}"
+		Dim QueryString As String = $"LastName={Uri.EscapeDataString(If(LastName, ""))}&ContactID={ContactID}&TeacherDependantsMask={TeacherDependantsMask}"
 
 		Dim Result As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByLastNameContactID", QueryString).ConfigureAwait(False)
 		Return Result
 	End Function
 
 	Public Async Function GetTeacherModelListByPostCodeAsync(PostCode As String, TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
-		Dim QueryString As String = $"PostCode={PostCode}&TeacherDependantsMask={TeacherDependantsMask}"
+		Dim QueryString As String = $"PostCode={Uri.EscapeDataString(If(PostCode, ""))}&TeacherDependantsMask={TeacherDependantsMask}"
 
 		Dim Result As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByPostCode", QueryString).ConfigureAwait(False)
 		Return Result
