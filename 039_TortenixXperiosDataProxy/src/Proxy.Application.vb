@@ -27,7 +27,7 @@ Public Class ApplicationProxy : Inherits TortenixBaseProxy
 	''' </summary>
 	Public Async Function CheckForDuplicateApplicationAsync(ContactID As Guid, PupilID As Guid, ActivityID As Guid, PupilFirstName As String, PupilLastName As String, ServiceCategory As Integer) As Task(Of ServerModelListReplyContext(Of Application_CheckForDuplicateApplicationModel))
 
-		Dim queryString As String = $"ContactID={ContactID}&PupilID={PupilID}&ActivityID={ActivityID}&PupilFirstName={PupilFirstName}&PupilLastName={PupilLastName}&ServiceCategory={ServiceCategory}"
+		Dim queryString As String = $"ContactID={ContactID}&PupilID={PupilID}&ActivityID={ActivityID}&PupilFirstName={Uri.EscapeDataString(If(PupilFirstName, ""))}&PupilLastName={Uri.EscapeDataString(If(PupilLastName, ""))}&ServiceCategory={ServiceCategory}"
 		Return Await Me.GetModelListAsync(Of Application_CheckForDuplicateApplicationModel)($"Application/CheckForDuplicateApplication", queryString).ConfigureAwait(False)
 
 
