@@ -80,7 +80,12 @@ Public Class PupilExamProxy : Inherits TortenixBaseProxy
 				' carries the name this method checked.
 				Dim wsSQL As List(Of String) = Models.PupilExamModel.GetCreateSQLite(Me.UseMasterDatabase)
 				For Each sSQL As String In wsSQL
-					LocalDatabase.ExecuteLocalSQL(sSQL, dbc.Connection)
+					Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sSQL, dbc.Connection)
+					If Not createReply.Success Then
+						rc.Success = False
+						rc.ErrorContext = createReply.ErrorContext
+						Return rc
+					End If
 				Next
 
 				' False tells the caller the table was just created and holds no rows. True
@@ -253,7 +258,7 @@ Public Class PupilExamProxy : Inherits TortenixBaseProxy
 									wUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 								Else
 									wUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-									wUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+									wUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
 								End If
 
 								Await wUpdateCommand.ExecuteNonQueryAsync()
@@ -291,7 +296,7 @@ Public Class PupilExamProxy : Inherits TortenixBaseProxy
 									wInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 									wInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 								Else
-									wInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+									wInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 									wInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
 								End If
 
@@ -300,11 +305,10 @@ Public Class PupilExamProxy : Inherits TortenixBaseProxy
 								rc.Success = False
 								rc.ErrorContext = ProxyHelper.GetErrorContext(insertex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 								rc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(wInsertCommand)
-								' An insert failure leaves the loop, and the commit below
-								' still runs, so rows written before it are kept. A failed
-								' check or update returns before the commit, and disposing the
-								' uncommitted transaction rolls back the whole batch.
-								Exit For
+								' Like a failed check or update, a failed insert returns before
+								' the commit, and disposing the uncommitted transaction rolls
+								' back the whole batch.
+								Return rc
 							End Try
 
 						End If
@@ -315,10 +319,10 @@ Public Class PupilExamProxy : Inherits TortenixBaseProxy
 					rc.Success = False
 					rc.ErrorContext = ProxyHelper.GetErrorContext(sqlex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 					rc.ErrorContext.AdditionalInformation = "Connection String : " & dbc.Connection.ConnectionString
+					Return rc
 				End Try
 
-				' Reached after a normal loop end, after an insert failure and after the outer
-				' catch. Only the early returns above skip it.
+				' Reached only after a normal loop end. The early returns above skip it.
 				tr.Commit()
 
 			End Using
@@ -575,7 +579,7 @@ Public Class PupilExamProxy : Inherits TortenixBaseProxy
 	''' Gets PupilExam model records for a given ExamBoard
 	''' </summary>
 	Public Async Function GetPupilExamModelListByExamBoardAsync(ByVal ExamBoard As Guid) As Task(Of ServerModelListReplyContext(Of Models.PupilExamModel))
-		Dim wsParams As String = String.Format("ExamBoard={0}" & vbTab & vbTab, ExamBoard)
+		Dim wsParams As String = String.Format("ExamBoard={0}", ExamBoard)
 		Return Await MyBase.GetModelListAsync(Of Models.PupilExamModel)("PupilExam/GetPupilExamModelListByExamBoard", wsParams).ConfigureAwait(False)
 	End Function
 
@@ -583,7 +587,7 @@ Public Class PupilExamProxy : Inherits TortenixBaseProxy
 	''' Gets PupilExam model records for a given PupilID
 	''' </summary>
 	Public Async Function GetPupilExamModelListByPupilIDAsync(ByVal PupilID As Guid) As Task(Of ServerModelListReplyContext(Of Models.PupilExamModel))
-		Dim wsParams As String = String.Format("PupilID={0}" & vbTab & vbTab, PupilID)
+		Dim wsParams As String = String.Format("PupilID={0}", PupilID)
 		Return Await MyBase.GetModelListAsync(Of Models.PupilExamModel)("PupilExam/GetPupilExamModelListByPupilID", wsParams).ConfigureAwait(False)
 	End Function
 
@@ -591,7 +595,7 @@ Public Class PupilExamProxy : Inherits TortenixBaseProxy
 	''' Gets PupilExam model records for a given TeacherID
 	''' </summary>
 	Public Async Function GetPupilExamModelListByTeacherIDAsync(ByVal TeacherID As Guid) As Task(Of ServerModelListReplyContext(Of Models.PupilExamModel))
-		Dim wsParams As String = String.Format("TeacherID={0}" & vbTab & vbTab, TeacherID)
+		Dim wsParams As String = String.Format("TeacherID={0}", TeacherID)
 		Return Await MyBase.GetModelListAsync(Of Models.PupilExamModel)("PupilExam/GetPupilExamModelListByTeacherID", wsParams).ConfigureAwait(False)
 	End Function
 
