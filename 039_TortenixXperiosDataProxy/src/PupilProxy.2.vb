@@ -30,27 +30,27 @@ Partial Public Class PupilProxy
   End Function
 
   Async Function GetPupilModelListByPupilIDAsync(PupilID As Guid) As Task(Of ServerModelListReplyContext(Of PupilModel))
-    Dim ParameterString As String = $"PupilID={PupilID}{vbTab}{vbTab}"
+    Dim ParameterString As String = $"PupilID={PupilID}"
     Return Await GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByPupilID", ParameterString).ConfigureAwait(False)
   End Function
 
   Async Function GetPupilModelListByContact1IDAsync(Contact1ID As Guid) As Task(Of ServerModelListReplyContext(Of PupilModel))
-    Dim ParameterString As String = $"Contact1ID={Contact1ID}{vbTab}{vbTab}"
+    Dim ParameterString As String = $"Contact1ID={Contact1ID}"
     Return Await GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByContact1ID", ParameterString).ConfigureAwait(False)
   End Function
 
   Async Function GetPupilModelListByContact2IDAsync(Contact2ID As Guid) As Task(Of ServerModelListReplyContext(Of PupilModel))
-    Dim ParameterString As String = $"Contact2ID={Contact2ID}{vbTab}{vbTab}"
+    Dim ParameterString As String = $"Contact2ID={Contact2ID}"
     Return Await GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByContact2ID", ParameterString).ConfigureAwait(False)
   End Function
 
   Async Function GetPupilModelListByDisability1Async(Disability1 As Guid) As Task(Of ServerModelListReplyContext(Of PupilModel))
-    Dim ParameterString As String = $"Disability1={Disability1}{vbTab}{vbTab}"
+    Dim ParameterString As String = $"Disability1={Disability1}"
     Return Await GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByDisability1", ParameterString).ConfigureAwait(False)
   End Function
 
   Async Function GetPupilModelListByDisability2Async(Disability2 As Guid) As Task(Of ServerModelListReplyContext(Of PupilModel))
-    Dim ParameterString As String = $"Disability2={Disability2}{vbTab}{vbTab}"
+    Dim ParameterString As String = $"Disability2={Disability2}"
     Return Await GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByDisability2", ParameterString).ConfigureAwait(False)
   End Function
 
