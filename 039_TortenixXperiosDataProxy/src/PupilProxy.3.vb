@@ -11,14 +11,14 @@ Partial Public Class PupilProxy
 	''' Disability8 variants follow the same pattern.
 	''' </summary>
 	Public Async Function GetPupilModelListByDisability3Async(ByVal Disability3 As Guid) As Task(Of ServerModelListReplyContext(Of PupilModel))
-		Dim params As String = String.Format("Disability3={0}{1}", Disability3, vbTab & vbTab)
+		Dim params As String = String.Format("Disability3={0}", Disability3)
 		' ConfigureAwait(False) means the rest of the method does not return to the caller's
 		' synchronization context. The method touches no UI state after the await.
 		Dim result = Await GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByDisability3", params).ConfigureAwait(False)
 		Return result
 	End Function
 	Public Async Function GetPupilModelListByDisability4Async(ByVal Disability4 As Guid) As Task(Of ServerModelListReplyContext(Of PupilModel))
-		Dim params As String = String.Format("Disability4={0}{1}", Disability4, vbTab & vbTab)
+		Dim params As String = String.Format("Disability4={0}", Disability4)
 		Dim result = Await GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByDisability4", params).ConfigureAwait(False)
 		Return result
 	End Function
@@ -39,22 +39,22 @@ Partial Public Class PupilProxy
 	End Function
 
 	Public Async Function GetPupilModelListByDisability5Async(ByVal Disability5 As Guid) As Task(Of ServerModelListReplyContext(Of PupilModel))
-		Dim params As String = String.Format("Disability5={0}{1}", Disability5, vbTab & vbTab)
+		Dim params As String = String.Format("Disability5={0}", Disability5)
 		Dim result = Await GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByDisability5", params).ConfigureAwait(False)
 		Return result
 	End Function
 	Public Async Function GetPupilModelListByDisability6Async(ByVal Disability6 As Guid) As Task(Of ServerModelListReplyContext(Of PupilModel))
-		Dim params As String = String.Format("Disability6={0}{1}", Disability6, vbTab & vbTab)
+		Dim params As String = String.Format("Disability6={0}", Disability6)
 		Dim result = Await GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByDisability6", params).ConfigureAwait(False)
 		Return result
 	End Function
 	Public Async Function GetPupilModelListByDisability7Async(ByVal Disability7 As Guid) As Task(Of ServerModelListReplyContext(Of PupilModel))
-		Dim params As String = String.Format("Disability7={0}{1}", Disability7, vbTab & vbTab)
+		Dim params As String = String.Format("Disability7={0}", Disability7)
 		Dim result = Await GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByDisability7", params).ConfigureAwait(False)
 		Return result
 	End Function
 	Public Async Function GetPupilModelListByDisability8Async(ByVal Disability8 As Guid) As Task(Of ServerModelListReplyContext(Of PupilModel))
-		Dim params As String = String.Format("Disability8={0}{1}", Disability8, vbTab & vbTab)
+		Dim params As String = String.Format("Disability8={0}", Disability8)
 		Dim result = Await GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByDisability8", params).ConfigureAwait(False)
 		Return result
 	End Function
