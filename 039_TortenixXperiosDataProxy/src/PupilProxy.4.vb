@@ -16,7 +16,7 @@ Partial Public Class PupilProxy
         ' The Guid is written in its default 36-character hyphenated form. ConfigureAwait(False)
         ' lets the call resume off the caller's context, so a caller that blocks on the result
         ' from a UI thread does not deadlock. Each call returns one page only.
-        Return Await Me.GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByEthnicGroup", String.Format("EthnicGroup={0}" & vbTab & vbTab, EthnicGroup)).ConfigureAwait(False)
+        Return Await Me.GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByEthnicGroup", String.Format("EthnicGroup={0}", EthnicGroup)).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -25,7 +25,7 @@ Partial Public Class PupilProxy
     ''' <param name="Gender">The parent identifier for which to filter.</param>
     ''' <returns>A single page of PupilModel objects.</returns>    
     Public Async Function GetPupilModelListByGenderAsync(ByVal Gender As Guid) As Task(Of ServerModelListReplyContext(Of PupilModel))
-        Return Await Me.GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByGender", String.Format("Gender={0}" & vbTab & vbTab, Gender)).ConfigureAwait(False)
+        Return Await Me.GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByGender", String.Format("Gender={0}", Gender)).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -34,7 +34,7 @@ Partial Public Class PupilProxy
     ''' <param name="Contact1RelationshipType">The parent identifier for which to filter.</param>
     ''' <returns>A single page of PupilModel objects.</returns>    
     Public Async Function GetPupilModelListByContact1RelationshipTypeAsync(ByVal Contact1RelationshipType As Guid) As Task(Of ServerModelListReplyContext(Of PupilModel))
-        Return Await Me.GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByContact1RelationshipType", String.Format("Contact1RelationshipType={0}" & vbTab & vbTab, Contact1RelationshipType)).ConfigureAwait(False)
+        Return Await Me.GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByContact1RelationshipType", String.Format("Contact1RelationshipType={0}", Contact1RelationshipType)).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -43,7 +43,7 @@ Partial Public Class PupilProxy
     ''' <param name="Contact2RelationshipType">The parent identifier for which to filter.</param>
     ''' <returns>A single page of PupilModel objects.</returns>    
     Public Async Function GetPupilModelListByContact2RelationshipTypeAsync(ByVal Contact2RelationshipType As Guid) As Task(Of ServerModelListReplyContext(Of PupilModel))
-        Return Await Me.GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByContact2RelationshipType", String.Format("Contact2RelationshipType={0}" & vbTab & vbTab, Contact2RelationshipType)).ConfigureAwait(False)
+        Return Await Me.GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByContact2RelationshipType", String.Format("Contact2RelationshipType={0}", Contact2RelationshipType)).ConfigureAwait(False)
     End Function
 
 
@@ -66,7 +66,7 @@ Partial Public Class PupilProxy
     Public Async Function GetPupilModelListByContactNameContactIDAsync(ByVal ContactName As String, ByVal ContactID As Guid) As Task(Of ServerModelListReplyContext(Of PupilModel))
         ' Both values go into one query, so the server filters on the pair and not on either one
         ' alone.
-        Return Await Me.GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByContactNameContactID", String.Format("ContactName={0}&ContactID={1}", ContactName, ContactID)).ConfigureAwait(False)
+        Return Await Me.GetModelListAsync(Of PupilModel)("Pupil/GetPupilModelListByContactNameContactID", String.Format("ContactName={0}&ContactID={1}", Uri.EscapeDataString(If(ContactName, "")), ContactID)).ConfigureAwait(False)
     End Function
 
     ''' <summary>
