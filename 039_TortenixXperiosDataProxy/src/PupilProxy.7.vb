@@ -168,7 +168,7 @@ Partial Public Class PupilProxy
                                     UpdateSqliteCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     UpdateSqliteCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    UpdateSqliteCommand.Parameters.AddWithValue("@LastSyncDateTime", PupilModel.LastSyncDateTime)
+                                    UpdateSqliteCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{PupilModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
                                 ' The number of affected rows is not checked. Execution errors are
@@ -256,7 +256,7 @@ Partial Public Class PupilProxy
                                     CreateSQLiteCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     CreateSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    CreateSQLiteCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    CreateSQLiteCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     CreateSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{PupilModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
@@ -267,10 +267,9 @@ Partial Public Class PupilProxy
                                 ServerReplyContext.Success = False
                                 ServerReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 ServerReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(CreateSQLiteCommand)
-                                ' Exit For leaves the loop but not the method. Control reaches the
-                                ' Commit below, so pupils written before this one are kept and
-                                ' later pupils are not attempted.
-                                Exit For
+                                ' Returning before the Commit rolls back the pupils written before
+                                ' this one, and later pupils are not attempted.
+                                Return ServerReplyContext
                             End Try
                         End If
 
@@ -280,13 +279,13 @@ Partial Public Class PupilProxy
                     ServerReplyContext.Success = False
                     ServerReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     ' This handler covers failures outside the per-pupil handlers, such as
-                    ' building the commands. Execution then continues to the Commit.
+                    ' building the commands. It returns before the Commit.
                     ServerReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & DatabaseConnection.Connection.ConnectionString
+                    Return ServerReplyContext
 
                 End Try
-                ' Commit is reached when the loop finishes, after an Exit For, and after the outer
-                ' Catch. It is skipped only by the early Returns above, where disposing the
-                ' transaction rolls it back instead.
+                ' Commit is reached only when the loop finishes. It is skipped by the early
+                ' Returns above, where disposing the transaction rolls it back instead.
                 SQLitetransaction.Commit()
             End Using
         End Using
