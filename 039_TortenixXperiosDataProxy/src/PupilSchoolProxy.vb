@@ -55,7 +55,12 @@ Partial Public Class PupilSchoolProxy
                 ' the schema lives in PupilSchoolModel and not in this class.
                 Dim PupilSchoolSQL As List(Of String) = PupilSchoolModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sql As String In PupilSchoolSQL
-                    LocalDatabase.ExecuteLocalSQL(sql, conn.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, conn.Connection)
+                    If Not createReply.Success Then
+                        ret.Success = createReply.Success
+                        ret.ErrorContext = createReply.ErrorContext
+                        Return ret
+                    End If
                 Next
                 ' False here does not mean failure, because Success stays true. It tells the
                 ' caller the table was just created or rebuilt and so is empty.
@@ -159,7 +164,7 @@ Partial Public Class PupilSchoolProxy
                                                 sqlupdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             Else
                                                 sqlupdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                                sqlupdate.Parameters.AddWithValue("@LastSyncDateTime", PupilSchoolModel.LastSyncDateTime)
+                                                sqlupdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", PupilSchoolModel.LastSyncDateTime))
                                             End If
                                             Await sqlupdate.ExecuteNonQueryAsync()
                                         Catch ex As Exception
@@ -182,7 +187,7 @@ Partial Public Class PupilSchoolProxy
                                                 sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             Else
-                                                sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                                sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                                 sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", PupilSchoolModel.LastSyncDateTime))
                                             End If
                                             Await sqlInsert.ExecuteNonQueryAsync()
@@ -192,7 +197,7 @@ Partial Public Class PupilSchoolProxy
                                             ret.Success = False
                                             ret.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             ret.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlInsert)
-                                            Exit For
+                                            Return ret
                                         End Try
                                     End If
                                 Next
@@ -204,6 +209,7 @@ Partial Public Class PupilSchoolProxy
                     ret.Success = False
                     ret.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     ret.ErrorContext.AdditionalInformation = "Connection String : " & conn.Connection.ConnectionString
+                    Return ret
                 End Try
                 trans.Commit()
 
@@ -401,17 +407,17 @@ Partial Public Class PupilSchoolProxy
         Return Await GetModelAsync(Of PupilSchoolModel)("PupilSchool", query).ConfigureAwait(False)
     End Function
     Public Async Function GetPupilSchoolModelListByPupilIDAsync(PupilID As Guid) As Task(Of ServerModelListReplyContext(Of PupilSchoolModel))
-        Dim query As String = String.Format("PupilID={0}" & vbTab & vbTab, PupilID)
+        Dim query As String = String.Format("PupilID={0}", PupilID)
         Return Await GetModelListAsync(Of PupilSchoolModel)("PupilSchool/GetPupilSchoolModelListByPupilID", query).ConfigureAwait(False)
     End Function
     Public Async Function GetPupilSchoolModelListBySchoolIDAsync(SchoolID As Guid) As Task(Of ServerModelListReplyContext(Of PupilSchoolModel))
-        Dim query As String = String.Format("SchoolID={0}" & vbTab & vbTab, SchoolID)
+        Dim query As String = String.Format("SchoolID={0}", SchoolID)
         Return Await GetModelListAsync(Of PupilSchoolModel)("PupilSchool/GetPupilSchoolModelListBySchoolID", query).ConfigureAwait(False)
     End Function
     Public Async Function GetPupilSchoolModelListByPupilIDStartDateAsync(PupilID As Guid, StartDate As Date) As Task(Of ServerModelListReplyContext(Of PupilSchoolModel))
         ' The date goes into the query in ISO form with millisecond precision and a literal Z
-        ' suffix. The value is not converted first, so its Kind has no effect on the text.
-        Dim query As String = String.Format("PupilID={0}&StartDate={1}", PupilID, StartDate.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"))
+        ' suffix, after conversion to UTC as the other date queries do.
+        Dim query As String = String.Format("PupilID={0}&StartDate={1}", PupilID, StartDate.ToUniversalTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"))
         Return Await GetModelListAsync(Of PupilSchoolModel)("PupilSchool/GetPupilSchoolModelListByPupilIDStartDate", query).ConfigureAwait(False)
     End Function
     ''' <summary>
