@@ -16,10 +16,10 @@ Partial Public Class PurchaseProxy
         Term5InvoiceLineID As Guid) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
 
         ' The parameter text is the key, '=', the Guid in its default 36-character hyphenated
-        ' form, then two tab characters. Here that is 19 + 36 + 2 = 57 characters.
+        ' form. Here that is 19 + 36 = 55 characters.
         ' ConfigureAwait(False) is fine because nothing after the await needs the caller's
         ' context.
-        Dim Results = Await Me.GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByTerm5InvoiceLineID", $"Term5InvoiceLineID={Term5InvoiceLineID}{vbTab}{vbTab}").ConfigureAwait(False)
+        Dim Results = Await Me.GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByTerm5InvoiceLineID", $"Term5InvoiceLineID={Term5InvoiceLineID}").ConfigureAwait(False)
 
         Return Results
 
@@ -29,7 +29,7 @@ Partial Public Class PurchaseProxy
     Public Async Function GetPurchaseModelListByTerm6InvoiceLineIDAsync(
         Term6InvoiceLineID As Guid) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
 
-        Dim Results = Await Me.GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByTerm6InvoiceLineID", $"Term6InvoiceLineID={Term6InvoiceLineID}{vbTab}{vbTab}").ConfigureAwait(False)
+        Dim Results = Await Me.GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByTerm6InvoiceLineID", $"Term6InvoiceLineID={Term6InvoiceLineID}").ConfigureAwait(False)
 
         Return Results
 
@@ -41,7 +41,7 @@ Partial Public Class PurchaseProxy
 
         ' The service receives the key written inside the string, not the argument's name. This
         ' key has no ID suffix, so copying a pattern from another method must keep that spelling.
-        Dim Results = Await Me.GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByAdditionalInformationForm", $"AdditionalInformationForm={AdditionalInformationForm}{vbTab}{vbTab}").ConfigureAwait(False)
+        Dim Results = Await Me.GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByAdditionalInformationForm", $"AdditionalInformationForm={AdditionalInformationForm}").ConfigureAwait(False)
 
         Return Results
 
@@ -51,7 +51,7 @@ Partial Public Class PurchaseProxy
     Public Async Function GetPurchaseModelListByPupilIDAsync(
         PupilID As Guid) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
 
-        Dim Results = Await Me.GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByPupilID", $"PupilID={PupilID}{vbTab}{vbTab}").ConfigureAwait(False)
+        Dim Results = Await Me.GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByPupilID", $"PupilID={PupilID}").ConfigureAwait(False)
 
         Return Results
 
@@ -61,7 +61,7 @@ Partial Public Class PurchaseProxy
     Public Async Function GetPurchaseModelListByResourceGroupAsync(
         ResourceGroup As Guid) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
 
-        Dim Results = Await Me.GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByResourceGroup", $"ResourceGroup={ResourceGroup}{vbTab}{vbTab}").ConfigureAwait(False)
+        Dim Results = Await Me.GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByResourceGroup", $"ResourceGroup={ResourceGroup}").ConfigureAwait(False)
 
         Return Results
 
@@ -71,7 +71,7 @@ Partial Public Class PurchaseProxy
     Public Async Function GetPurchaseModelListByResourceTypeAsync(
         ResourceType As Guid) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
 
-        Dim Results = Await Me.GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByResourceType", $"ResourceType={ResourceType}{vbTab}{vbTab}").ConfigureAwait(False)
+        Dim Results = Await Me.GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByResourceType", $"ResourceType={ResourceType}").ConfigureAwait(False)
 
         Return Results
 
@@ -81,7 +81,7 @@ Partial Public Class PurchaseProxy
     Public Async Function GetPurchaseModelListByServiceTypeAsync(
         ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
 
-        Dim Results = Await Me.GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByServiceType", $"ServiceType={ServiceType}{vbTab}{vbTab}").ConfigureAwait(False)
+        Dim Results = Await Me.GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByServiceType", $"ServiceType={ServiceType}").ConfigureAwait(False)
 
         Return Results
 
