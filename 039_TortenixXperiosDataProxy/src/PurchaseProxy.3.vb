@@ -8,7 +8,7 @@ Partial Public Class PurchaseProxy
     Inherits TortenixBaseProxy
 
     Public Async Function GetPurchaseModelListByVATCodeAsync(VATCode As Guid) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
-        Dim ps As String = $"VATCode={VATCode.ToString}{vbTab}{vbTab}"
+        Dim ps As String = $"VATCode={VATCode.ToString}"
         Return Await Me.GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByVATCode", ps).ConfigureAwait(False)
     End Function
 
@@ -46,7 +46,7 @@ Partial Public Class PurchaseProxy
 
     Public Async Function UpdatePurchaseToSyncAsync(RecordInSync As Boolean, PurchaseModel As PurchaseModel) As Task(Of ServerReplyContext)
         ' A single purchase is wrapped in a one-item list to reuse the list path.
-        Return Await Me.UpdatePurchaseListToSyncAsync(RecordInSync, New List(Of PurchaseModel)({PurchaseModel}))
+        Return Await Me.UpdatePurchaseListToSyncAsync(RecordInSync, New List(Of PurchaseModel)({PurchaseModel})).ConfigureAwait(False)
     End Function
 
 End Class
