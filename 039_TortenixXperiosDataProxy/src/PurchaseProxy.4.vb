@@ -125,7 +125,7 @@ Partial Public Class PurchaseProxy
                                     m_UpdateQuery.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     m_UpdateQuery.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    m_UpdateQuery.Parameters.AddWithValue("@LastSyncDateTime", PurchaseModel.LastSyncDateTime)
+                                    m_UpdateQuery.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", PurchaseModel.LastSyncDateTime))
                                 End If
 
                                 Await m_UpdateQuery.ExecuteNonQueryAsync()
@@ -178,7 +178,7 @@ Partial Public Class PurchaseProxy
                                     m_InsertQuery.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     m_InsertQuery.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    m_InsertQuery.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    m_InsertQuery.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     m_InsertQuery.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", PurchaseModel.LastSyncDateTime))
                                 End If
 
@@ -187,7 +187,7 @@ Partial Public Class PurchaseProxy
                                 m_Status.Success = False
                                 m_Status.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 m_Status.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(m_InsertQuery)
-                                Exit For
+                                Return m_Status
                             End Try
                         End If
 
@@ -195,11 +195,12 @@ Partial Public Class PurchaseProxy
 
                 Catch ex As Exception
                     ' This catch handles only errors that escape the inner handlers, and it
-                    ' records the connection string for diagnosis. It does not leave the method,
-                    ' so execution continues to the commit below.
+                    ' records the connection string for diagnosis. It returns before the commit
+                    ' below, so the batch is rolled back.
                     m_Status.Success = False
                     m_Status.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     m_Status.ErrorContext.AdditionalInformation = "Connection String : " & m_DB.Connection.ConnectionString
+                    Return m_Status
                 End Try
                 m_Transaction.Commit()
             End Using
