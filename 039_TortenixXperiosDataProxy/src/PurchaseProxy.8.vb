@@ -65,7 +65,7 @@ Partial Public Class PurchaseProxy
 	''' Returns a list of Purchase objects given by the AcademicYear
 	''' </summary>
 	Public Async Function GetPurchaseModelListByAcademicYearAsync(ByVal AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
-		Dim queryString As String = $"AcademicYear={AcademicYear}" & vbTab & vbTab
+		Dim queryString As String = $"AcademicYear={AcademicYear}"
 
 		' The route names the filter action on the Purchase controller; the key in queryString
 		' must match that action's parameter name.
@@ -77,7 +77,7 @@ Partial Public Class PurchaseProxy
 	''' Returns a list of Purchase objects given by the ActivityRate
 	''' </summary>
 	Public Async Function GetPurchaseModelListByActivityRateAsync(ByVal ActivityRate As Guid) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
-		Dim queryString As String = $"ActivityRate={ActivityRate}" & vbTab & vbTab
+		Dim queryString As String = $"ActivityRate={ActivityRate}"
 
 		Dim RetVal As ServerModelListReplyContext(Of PurchaseModel) = Await GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByActivityRate", queryString).ConfigureAwait(False)
 		Return RetVal
@@ -87,7 +87,7 @@ Partial Public Class PurchaseProxy
 	''' Returns a list of Purchase objects given by the Booker
 	''' </summary>
 	Public Async Function GetPurchaseModelListByBookerAsync(ByVal Booker As Guid) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
-		Dim queryString As String = $"Booker={Booker}" & vbTab & vbTab
+		Dim queryString As String = $"Booker={Booker}"
 
 		Dim RetVal As ServerModelListReplyContext(Of PurchaseModel) = Await GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByBooker", queryString).ConfigureAwait(False)
 		Return RetVal
