@@ -11,9 +11,8 @@ Partial Public Class PurchaseProxy
                                                            ByVal Debtor As Guid
                                                            ) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
 
-        ' The Guid is written in its default hyphenated form, and the two trailing tab characters
-        ' are part of the string sent, so keep this exact shape.
-        Dim parameters As String = $"Debtor={Debtor}" + vbTab + vbTab
+        ' The Guid is written in its default hyphenated form.
+        Dim parameters As String = $"Debtor={Debtor}"
         ' ConfigureAwait(False) lets the rest of this method run on any thread, not the caller's
         ' captured context.
         Dim reply As ServerModelListReplyContext(Of PurchaseModel) = Await Me.GetModelListAsync(Of PurchaseModel)($"Purchase/GetPurchaseModelListByDebtor", parameters).ConfigureAwait(False)
@@ -28,8 +27,8 @@ Partial Public Class PurchaseProxy
                                                            ByVal Term1InvoiceLineID As Guid
                                                            ) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
 
-        ' This uses the same shape as the debtor query: name=value, then two tabs.
-        Dim parameters As String = $"Term1InvoiceLineID={Term1InvoiceLineID}" + vbTab + vbTab
+        ' This uses the same shape as the debtor query: name=value.
+        Dim parameters As String = $"Term1InvoiceLineID={Term1InvoiceLineID}"
         Dim reply As ServerModelListReplyContext(Of PurchaseModel) = Await Me.GetModelListAsync(Of PurchaseModel)($"Purchase/GetPurchaseModelListByTerm1InvoiceLineID", parameters).ConfigureAwait(False)
         Return reply
 
