@@ -77,7 +77,12 @@ Partial Public Class PurchaseProxy
                 End If
                 Dim CreateSQL As List(Of String) = PurchaseModel.GetCreateSQLite(UseMasterDatabase)
                 For Each SQL In CreateSQL
-                    LocalDatabase.ExecuteLocalSQL(SQL, DB.Connection)
+                    Dim CreateSR As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQL, DB.Connection)
+                    If Not CreateSR.Success Then
+                        SUR.Success = False
+                        SUR.ErrorContext = CreateSR.ErrorContext
+                        Return SUR
+                    End If
                 Next
                 SUR.ReplyObject = False
             End If
@@ -198,15 +203,15 @@ Partial Public Class PurchaseProxy
     Public Async Function GetPurchaseModelListByTerm2InvoiceLineIDAsync(Term2InvoiceLineID As System.Guid) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
         ' The GUID is written in its default hyphenated form into the filter sent with the
         ' request.
-        Dim Filter As String = String.Format("Term2InvoiceLineID={0}		", Term2InvoiceLineID)
+        Dim Filter As String = String.Format("Term2InvoiceLineID={0}", Term2InvoiceLineID)
         Return Await GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByTerm2InvoiceLineID", Filter).ConfigureAwait(False)
     End Function
     Public Async Function GetPurchaseModelListByTerm3InvoiceLineIDAsync(Term3InvoiceLineID As System.Guid) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
-        Dim Filter As String = String.Format("Term3InvoiceLineID={0}		", Term3InvoiceLineID)
+        Dim Filter As String = String.Format("Term3InvoiceLineID={0}", Term3InvoiceLineID)
         Return Await GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByTerm3InvoiceLineID", Filter).ConfigureAwait(False)
     End Function
     Public Async Function GetPurchaseModelListByTerm4InvoiceLineIDAsync(Term4InvoiceLineID As System.Guid) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
-        Dim Filter As String = String.Format("Term4InvoiceLineID={0}		", Term4InvoiceLineID)
+        Dim Filter As String = String.Format("Term4InvoiceLineID={0}", Term4InvoiceLineID)
         Return Await GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByTerm4InvoiceLineID", Filter).ConfigureAwait(False)
     End Function
 
