@@ -31,11 +31,11 @@ Public Class QueryFavouriteProxy
         Return Await Me.GetModelAsync(Of QueryFavouriteModel)("QueryFavourite", Params).ConfigureAwait(False)
     End Function
     Public Async Function GetQueryFavouriteModelListByQueryIDAsync(QueryID As Guid) As Task(Of ServerModelListReplyContext(Of QueryFavouriteModel))
-        Dim Params As String = $"QueryID={QueryID.ToString()}		"
+        Dim Params As String = $"QueryID={QueryID.ToString()}"
         Return Await Me.GetModelListAsync(Of QueryFavouriteModel)("QueryFavourite/GetQueryFavouriteModelListByQueryID", Params).ConfigureAwait(False)
     End Function
     Public Async Function GetQueryFavouriteModelListByUserIDAsync(UserID As Guid) As Task(Of ServerModelListReplyContext(Of QueryFavouriteModel))
-        Dim Params As String = $"UserID={UserID.ToString()}		"
+        Dim Params As String = $"UserID={UserID.ToString()}"
         Return Await Me.GetModelListAsync(Of QueryFavouriteModel)("QueryFavourite/GetQueryFavouriteModelListByUserID", Params).ConfigureAwait(False)
     End Function
 #End Region
