@@ -79,7 +79,12 @@ Public Class QueryProxy
                 End If
                 Dim SQLLines As List(Of String) = QueryModel.GetCreateSQLite(UseMasterDatabase)
                 For Each strSQL In SQLLines
-                    LocalDatabase.ExecuteLocalSQL(strSQL, cn.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(strSQL, cn.Connection)
+                    If createReply.Success = False Then
+                        result.Success = False
+                        result.ErrorContext = createReply.ErrorContext
+                        Return result
+                    End If
                 Next
                 ' False tells the caller the table was newly created. True means the existing
                 ' table was already at TableVersionNo.
@@ -197,7 +202,7 @@ Public Class QueryProxy
                                         updateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     Else
                                         updateCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                        updateCmd.Parameters.AddWithValue("@LastSyncDateTime", mdl.LastSyncDateTime)
+                                        updateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{mdl.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                     End If
                                     Await updateCmd.ExecuteNonQueryAsync
                                 Catch ex As Exception
@@ -224,7 +229,7 @@ Public Class QueryProxy
                                         InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                         InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     Else
-                                        InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                        InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                         InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{mdl.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                     End If
                                     Await InsertCmd.ExecuteNonQueryAsync
