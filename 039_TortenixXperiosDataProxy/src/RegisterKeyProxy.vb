@@ -74,7 +74,12 @@ Public Class RegisterKeyProxy
 
                 Dim SQLCommandList As List(Of String) = RegisterKeyModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each sqlCommandString In SQLCommandList
-                    LocalDatabase.ExecuteLocalSQL(sqlCommandString, connection.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sqlCommandString, connection.Connection)
+                    If createReply.Success = False Then
+                        returnReply.Success = createReply.Success
+                        returnReply.ErrorContext = createReply.ErrorContext
+                        Return returnReply
+                    End If
                 Next
 
                 ' Tells the caller the table was rebuilt empty.
@@ -212,7 +217,7 @@ Public Class RegisterKeyProxy
                                             updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                         Else
                                             updateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                            updateCommand.Parameters.AddWithValue("@LastSyncDateTime", RegisterKey.LastSyncDateTime)
+                                            updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", RegisterKey.LastSyncDateTime))
 
                                         End If
 
@@ -249,7 +254,7 @@ Public Class RegisterKeyProxy
                                             insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                             insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                         Else
-                                            insertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                            insertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", RegisterKey.LastSyncDateTime))
                                         End If
 
@@ -259,10 +264,9 @@ Public Class RegisterKeyProxy
                                         returnReply.Success = False
                                         returnReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                         returnReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCommand)
-                                        ' An insert failure leaves the loop but still reaches
-                                        ' the commit below. Rows written before it are kept,
-                                        ' and the reply reports the failure.
-                                        Exit For
+                                        ' Returns before the commit, so rows written earlier in
+                                        ' this call are rolled back.
+                                        Return returnReply
                                     End Try
 
                                 End If
@@ -271,11 +275,10 @@ Public Class RegisterKeyProxy
                             returnReply.Success = False
                             returnReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                             returnReply.ErrorContext.AdditionalInformation = "Connection String : " & Connection.Connection.ConnectionString
+                            Return returnReply
                         End Try
 
 
-                        ' Also reached after the outer catch, so whatever succeeded before an
-                        ' exception there is committed.
                         transaction.Commit()
 
                     End Using
