@@ -68,6 +68,11 @@ Partial Public Class RelationshipTypeProxy
                 Dim SQL = Models.RelationshipTypeModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each s In SQL
                     Dim ctrc = LocalDatabase.ExecuteLocalSQL(s, db.Connection)
+                    If Not ctrc.Success Then
+                        rc.Success = False
+                        rc.ErrorContext = ctrc.ErrorContext
+                        Return rc
+                    End If
                 Next
                 ' False tells the caller the table was created or rebuilt and is empty. True
                 ' means it already existed at the current version.
@@ -181,7 +186,7 @@ Partial Public Class RelationshipTypeProxy
                                     UpdCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     UpdCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    UpdCmd.Parameters.AddWithValue("@LastSyncDateTime", RelationshipTypeModel.LastSyncDateTime)
+                                    UpdCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", RelationshipTypeModel.LastSyncDateTime))
                                 End If
                                 Await UpdCmd.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -202,7 +207,7 @@ Partial Public Class RelationshipTypeProxy
                                     InsCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     InsCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    InsCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    InsCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     InsCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", RelationshipTypeModel.LastSyncDateTime))
                                 End If
                                 Await InsCmd.ExecuteNonQueryAsync()
@@ -210,7 +215,7 @@ Partial Public Class RelationshipTypeProxy
                                 rc.Success = False
                                 rc.ErrorContext = GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString())
                                 rc.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(InsCmd)
-                                Exit For
+                                Return rc
                             End Try
                         End If
 
@@ -219,6 +224,7 @@ Partial Public Class RelationshipTypeProxy
                     rc.Success = False
                     rc.ErrorContext = GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString())
                     rc.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
+                    Return rc
                 End Try
                 trn.Commit()
             End Using
