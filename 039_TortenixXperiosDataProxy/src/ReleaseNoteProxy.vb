@@ -57,7 +57,12 @@ Public Class ReleaseNoteProxy : Inherits TortenixBaseProxy
 				End If
 				Dim lsSQL As List(Of String) = ReleaseNoteModel.GetCreateSQLite(Me.UseMasterDatabase)
 				For Each sSQL As String In lsSQL
-					LocalDatabase.ExecuteLocalSQL(sSQL, DBC.Connection)
+					Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sSQL, DBC.Connection)
+					If createReply.Success = False Then
+						sr.Success = False
+						sr.ErrorContext = createReply.ErrorContext
+						Return sr
+					End If
 				Next
 
 				' False tells the caller that the table was created or rebuilt during this call.
@@ -195,7 +200,7 @@ Public Class ReleaseNoteProxy : Inherits TortenixBaseProxy
 
 											Else
 												updateCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-												updateCMD.Parameters.AddWithValue("@LastSyncDateTime", noteModel.LastSyncDateTime)
+												updateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", noteModel.LastSyncDateTime))
 											End If
 
 											Await updateCMD.ExecuteNonQueryAsync
@@ -220,7 +225,7 @@ Public Class ReleaseNoteProxy : Inherits TortenixBaseProxy
 												insertCMD.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
 												insertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 											Else
-												insertCMD.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+												insertCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 												insertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", noteModel.LastSyncDateTime))
 											End If
 											Await insertCMD.ExecuteNonQueryAsync
@@ -229,7 +234,7 @@ Public Class ReleaseNoteProxy : Inherits TortenixBaseProxy
 											sr.Success = False
 											sr.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
 											sr.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCMD)
-											Exit For
+											Return sr
 										End Try
 
 									End If
@@ -240,6 +245,7 @@ Public Class ReleaseNoteProxy : Inherits TortenixBaseProxy
 								sr.Success = False
 								sr.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
 								sr.ErrorContext.AdditionalInformation = "Connection String : " & DBC.Connection.ConnectionString
+								Return sr
 							End Try
 
 						End Using
