@@ -76,7 +76,12 @@ Public Class RemissionEvidenceProxy
         ' same connection.
         Dim sql As List(Of String) = RemissionEvidenceModel.GetCreateSQLite(UseMasterDatabase)
         For Each s As String In sql
-          LocalDatabase.ExecuteLocalSQL(s, dbc.Connection)
+          Dim createtable As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(s, dbc.Connection)
+          If createtable.Success = False Then
+            procedureReply.Success = False
+            procedureReply.ErrorContext = createtable.ErrorContext
+            Return procedureReply
+          End If
         Next
         procedureReply.ReplyObject = False
       End If
@@ -234,7 +239,7 @@ SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyC
                   updateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                 Else
                   updateCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                  updateCmd.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                  updateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                 End If
                 Await updateCmd.ExecuteNonQueryAsync()
               Catch ex As Exception
@@ -261,7 +266,7 @@ SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyC
                   insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                   insertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                 Else
-                  insertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                  insertCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                   insertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                 End If
                 Await insertCmd.ExecuteNonQueryAsync()
@@ -269,10 +274,9 @@ SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyC
                 procedureReply.Success = False
                 procedureReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 procedureReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCmd)
-                ' Unlike the select and update failures, this leaves the loop and still reaches
-                ' the commit below. Rows written before the failing insert are kept, and the
-                ' reply reports the failure.
-                Exit For
+                ' Like the select and update failures, this returns before the commit, so rows
+                ' written before the failing insert are rolled back.
+                Return procedureReply
               End Try
             End If
           Next
@@ -280,9 +284,10 @@ SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyC
           procedureReply.Success = False
           procedureReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
           procedureReply.ErrorContext.AdditionalInformation = $"Connection String : {dbc.Connection.ConnectionString}"
+          Return procedureReply
         End Try
 
-        ' Reached after a full loop, after an insert failure, or after the outer catch.
+        ' Reached only after a full loop.
         transaction.Commit()
       End Using
     End Using
@@ -495,25 +500,25 @@ SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyC
   End Function
 
   Public Async Function GetRemissionEvidenceModelListByGroupMemberIDAsync(GroupMemberID As Guid) As Task(Of ServerModelListReplyContext(Of RemissionEvidenceModel))
-    Dim parameters As String = $"GroupMemberID={GroupMemberID}{vbTab}{vbTab}"
+    Dim parameters As String = $"GroupMemberID={GroupMemberID}"
     Dim getRemissionEvidenceModelListReply As ServerModelListReplyContext(Of RemissionEvidenceModel) = Await GetModelListAsync(Of RemissionEvidenceModel)("RemissionEvidence/GetRemissionEvidenceModelListByGroupMemberID", parameters).ConfigureAwait(False)
     Return getRemissionEvidenceModelListReply
   End Function
 
   Public Async Function GetRemissionEvidenceModelListByHireIDAsync(HireID As Guid) As Task(Of ServerModelListReplyContext(Of RemissionEvidenceModel))
-    Dim parameters As String = $"HireID={HireID}{vbTab}{vbTab}"
+    Dim parameters As String = $"HireID={HireID}"
     Dim getRemissionEvidenceModelListReply As ServerModelListReplyContext(Of RemissionEvidenceModel) = Await GetModelListAsync(Of RemissionEvidenceModel)("RemissionEvidence/GetRemissionEvidenceModelListByHireID", parameters).ConfigureAwait(False)
     Return getRemissionEvidenceModelListReply
   End Function
 
   Public Async Function GetRemissionEvidenceModelListByServiceTypeCategoryAsync(ServiceTypeCategory As Byte) As Task(Of ServerModelListReplyContext(Of RemissionEvidenceModel))
-    Dim parameters As String = $"ServiceTypeCategory={ServiceTypeCategory}{vbTab}{vbTab}"
+    Dim parameters As String = $"ServiceTypeCategory={ServiceTypeCategory}"
     Dim getRemissionEvidenceModelListReply As ServerModelListReplyContext(Of RemissionEvidenceModel) = Await GetModelListAsync(Of RemissionEvidenceModel)("RemissionEvidence/GetRemissionEvidenceModelListByServiceTypeCategory", parameters).ConfigureAwait(False)
     Return getRemissionEvidenceModelListReply
   End Function
 
   Public Async Function GetRemissionEvidenceModelListByTuitionApplicantAsync(TuitionApplicant As Guid) As Task(Of ServerModelListReplyContext(Of RemissionEvidenceModel))
-    Dim parameters As String = $"TuitionApplicant={TuitionApplicant}{vbTab}{vbTab}"
+    Dim parameters As String = $"TuitionApplicant={TuitionApplicant}"
     Dim getRemissionEvidenceModelListReply As ServerModelListReplyContext(Of RemissionEvidenceModel) = Await GetModelListAsync(Of RemissionEvidenceModel)("RemissionEvidence/GetRemissionEvidenceModelListByTuitionApplicant", parameters).ConfigureAwait(False)
     Return getRemissionEvidenceModelListReply
   End Function
