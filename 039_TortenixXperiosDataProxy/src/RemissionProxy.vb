@@ -76,7 +76,12 @@ Public Class RemissionProxy
 
 				Dim CreateScripts As List(Of String) = RemissionModel.GetCreateSQLite(UseMasterDatabase)
 				For Each Script In CreateScripts
-					LocalDatabase.ExecuteLocalSQL(Script, dbc.Connection)
+					Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(Script, dbc.Connection)
+					If Not CreateReply.Success Then
+						reply.Success = False
+						reply.ErrorContext = CreateReply.ErrorContext
+						Return reply
+					End If
 				Next
 				' False tells the caller the table was just created or recreated and is empty.
 				' True means an existing table at the current version was kept.
@@ -213,7 +218,7 @@ Public Class RemissionProxy
 									updateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
 								Else
 									updateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-									updateCommand.Parameters.AddWithValue("@LastSyncDateTime", RemissionModel.LastSyncDateTime)
+									updateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{RemissionModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 								End If
 
 								Await updateCommand.ExecuteNonQueryAsync
@@ -250,7 +255,7 @@ Public Class RemissionProxy
 									insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 									insertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
 								Else
-									insertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+									insertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
 									insertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{RemissionModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 								End If
 
@@ -259,10 +264,9 @@ Public Class RemissionProxy
 								reply.Success = False
 								reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 								reply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(insertCommand)
-								' An insert failure leaves the loop instead of returning, so
-								' execution still reaches tran.Commit. Rows written before the
-								' failing record are kept, and the reply still reports the error.
-								Exit For
+								' An insert failure returns before tran.Commit, so rows written
+								' before the failing record are rolled back.
+								Return reply
 							End Try
 
 						End If
@@ -272,9 +276,8 @@ Public Class RemissionProxy
 					reply.Success = False
 					reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 					reply.ErrorContext.AdditionalInformation = "Connection String : " & dbc.Connection.ConnectionString
+					Return reply
 				End Try
-				' Commit also runs after the outer catch, so whatever was written before an
-				' unexpected exception is kept.
 				tran.Commit()
 			End Using
 		End Using
@@ -488,7 +491,7 @@ Public Class RemissionProxy
 	Public Async Function GetRemissionModelListByFundingAsync(Funding As Guid) As Task(Of ServerModelListReplyContext(Of RemissionModel))
 
 		' Set Parameters
-		Dim Params As String = $"Funding={Funding}		"
+		Dim Params As String = $"Funding={Funding}"
 		Return Await GetModelListAsync(Of RemissionModel)("Remission/GetRemissionModelListByFunding", Params).ConfigureAwait(False)
 
 	End Function
@@ -496,7 +499,7 @@ Public Class RemissionProxy
 	Public Async Function GetRemissionModelListByServiceTypeAsync(ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of RemissionModel))
 
 		' Set Parameters
-		Dim Params As String = $"ServiceType={ServiceType}		"
+		Dim Params As String = $"ServiceType={ServiceType}"
 		Return Await GetModelListAsync(Of RemissionModel)("Remission/GetRemissionModelListByServiceType", Params).ConfigureAwait(False)
 
 	End Function
