@@ -55,7 +55,12 @@ Public Function ValidateLocalTable() as ServerObjectReplyContext(of Boolean)
 			End If
 			Dim CrSQL as List(Of String) = RepairerModel.GetCreateSQLite(UseMasterDatabase)
 			For Each SQL In CrSQL
-				LocalDatabase.ExecuteLocalSQL(SQL,dbConn.Connection)
+				Dim CreateResult as ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQL,dbConn.Connection)
+				if CreateResult.Success = False then
+					Reply.Success = False
+					Reply.ErrorContext = CreateResult.ErrorContext
+					return Reply
+				End If
 			Next
 			' False tells the caller the table was just created or recreated and is empty. True
 			' means it was already at the current version.
@@ -142,28 +147,28 @@ Public Async Function GetRepairerModelAsync(RepairerID As Guid, IncludeContact A
 End Function
 
 Public Async Function GetRepairerModelListByRepairerIDAsync(RepairerID As Guid) as Task(Of ServerModelListReplyContext(Of RepairerModel))
-	Dim strParameters as String = $"RepairerID={RepairerID}" & vbTab & vbTab
+	Dim strParameters as String = $"RepairerID={RepairerID}"
 
 	Return Await GetModelListAsync(Of RepairerModel)($"Repairer/GetRepairerModelListByRepairerID", strParameters).ConfigureAwait(False)
 
 End Function
 
 Public Async Function GetRepairerModelListByContactNameContactIDAsync(ContactName As String,ContactID As Guid) as Task(Of ServerModelListReplyContext(Of RepairerModel))
-	Dim strParameters as String = $"ContactName={ContactName}&ContactID={ContactID}"
+	Dim strParameters as String = $"ContactName={Uri.EscapeDataString(If(ContactName, ""))}&ContactID={ContactID}"
 
 	Return Await GetModelListAsync(Of RepairerModel)($"Repairer/GetRepairerModelListByContactNameContactID", strParameters).ConfigureAwait(False)
 
 End Function
 
 Public Async Function GetRepairerModelListByLastNameContactIDAsync(LastName As String,ContactID As Guid) as Task(Of ServerModelListReplyContext(Of RepairerModel))
-	Dim strParameters as String = $"LastName={LastName}&ContactID={ContactID}"
+	Dim strParameters as String = $"LastName={Uri.EscapeDataString(If(LastName, ""))}&ContactID={ContactID}"
 
 	Return Await GetModelListAsync(Of RepairerModel)($"Repairer/GetRepairerModelListByLastNameContactID", strParameters).ConfigureAwait(False)
 
 End Function
 
 Public Async Function GetRepairerModelListByPostCodeAsync(PostCode As String) as Task(Of ServerModelListReplyContext(Of RepairerModel))
-	Dim strParameters as String = $"PostCode={PostCode}"
+	Dim strParameters as String = $"PostCode={Uri.EscapeDataString(If(PostCode, ""))}"
 
 	Return Await GetModelListAsync(Of RepairerModel)($"Repairer/GetRepairerModelListByPostCode", strParameters).ConfigureAwait(False)
 
@@ -177,7 +182,7 @@ Public Async Function GetRepairerModelListByZendevioContactIDAsync(ZendevioConta
 End Function
 
 Public Async Function GetRepairerModelListByTownAsync(Town As String) as Task(Of ServerModelListReplyContext(Of RepairerModel))
-	Dim strParameters as String = $"Town={Town}"
+	Dim strParameters as String = $"Town={Uri.EscapeDataString(If(Town, ""))}"
 
 	Return Await GetModelListAsync(Of RepairerModel)($"Repairer/GetRepairerModelListByTown", strParameters).ConfigureAwait(False)
 
@@ -185,7 +190,7 @@ End Function
 
 	
 Public Async Function GetRepairerModelListByEmailAsync(Email As String) as Task(Of ServerModelListReplyContext(Of RepairerModel))
-	Dim strParameters as String = $"Email={Email}"
+	Dim strParameters as String = $"Email={Uri.EscapeDataString(If(Email, ""))}"
 
 	Return Await GetModelListAsync(Of RepairerModel)($"Repairer/GetRepairerModelListByEmail", strParameters).ConfigureAwait(False)
 
@@ -193,7 +198,7 @@ End Function
 
 	
 Public Async Function GetRepairerModelListByWorkEmailAsync(WorkEmail As String) as Task(Of ServerModelListReplyContext(Of RepairerModel))
-	Dim strParameters as String = $"WorkEmail={WorkEmail}"
+	Dim strParameters as String = $"WorkEmail={Uri.EscapeDataString(If(WorkEmail, ""))}"
 
 	Return Await GetModelListAsync(Of RepairerModel)($"Repairer/GetRepairerModelListByWorkEmail", strParameters).ConfigureAwait(False)
 
@@ -201,7 +206,7 @@ End Function
 
 	
 Public Async Function GetRepairerModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmailAsync(Individual As Boolean,ContactName As String,FirstName As String,LastName As String,Email As String,FinanceEmail As String) as Task(Of ServerModelListReplyContext(Of RepairerModel))
-	Dim strParameters as String = $"Individual={Individual}&ContactName={ContactName}&FirstName={FirstName}&LastName={LastName}&Email={Email}&FinanceEmail={FinanceEmail}"
+	Dim strParameters as String = $"Individual={Individual}&ContactName={Uri.EscapeDataString(If(ContactName, ""))}&FirstName={Uri.EscapeDataString(If(FirstName, ""))}&LastName={Uri.EscapeDataString(If(LastName, ""))}&Email={Uri.EscapeDataString(If(Email, ""))}&FinanceEmail={Uri.EscapeDataString(If(FinanceEmail, ""))}"
 
 	Return Await GetModelListAsync(Of RepairerModel)($"Repairer/GetRepairerModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmail", strParameters).ConfigureAwait(False)
 
@@ -312,7 +317,7 @@ End Function
 									UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime",$"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
 								Else
 									UpdateCMD.Parameters.AddWithValue("@ModifiedDateTime",$"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-									UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime",RepairerModel.LastSyncDateTime)
+									UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime",$"{RepairerModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 								End If
 								Await UpdateCMD.ExecuteNonQueryAsync 
 							Catch Ex as Exception
@@ -330,7 +335,7 @@ End Function
 									InsertCMD.Parameters.AddWithValue("@ModifiedDateTime",DBNull.Value)
 									InsertCMD.Parameters.AddWithValue("@LastSyncDateTime",$"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
 								Else
-									InsertCMD.Parameters.AddWithValue("@ModifiedDateTime",DateTime.Now)
+									InsertCMD.Parameters.AddWithValue("@ModifiedDateTime",$"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
 									InsertCMD.Parameters.AddWithValue("@LastSyncDateTime",$"{RepairerModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 								End If
 								Await InsertCMD.ExecuteNonQueryAsync 
@@ -338,7 +343,7 @@ End Function
 								retVal.Success = False
 								retVal.ErrorContext = ProxyHelper.GetErrorContext(Ex, System.Reflection.MethodInfo.GetCurrentMethod().ToString)
 								retVal.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCMD)
-								Exit For
+								return retVal
 							End Try
 						end if
 					Next
@@ -346,6 +351,7 @@ End Function
 					retVal.Success = False
 					retVal.ErrorContext = ProxyHelper.GetErrorContext(Ex, System.Reflection.MethodInfo.GetCurrentMethod().ToString)
 					retVal.ErrorContext.AdditionalInformation = "Connection String : " & dbConn.Connection.ConnectionString
+					return retVal
 				End Try
 				dtTrans.Commit
 			End Using
