@@ -72,6 +72,11 @@ Public Class ReportCommentCategoryProxy : Inherits TortenixBaseProxy
                 Dim strcreate = ReportCommentCategoryModel.GetCreateSQLite(UseMasterDatabase)
                 For Each strC In strcreate
                     Dim errmsg = LocalDatabase.ExecuteLocalSQL(strC, con.Connection)
+                    If errmsg.Success = False Then
+                        reply.Success = False
+                        reply.ErrorContext = errmsg.ErrorContext
+                        Return reply
+                    End If
                 Next
                 reply.ReplyObject = False
             End If
@@ -183,7 +188,7 @@ Public Class ReportCommentCategoryProxy : Inherits TortenixBaseProxy
                                                 cmdup.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             Else
                                                 cmdup.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                                cmdup.Parameters.AddWithValue("@LastSyncDateTime", ReportCommentCategoryModel.LastSyncDateTime)
+                                                cmdup.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ReportCommentCategoryModel.LastSyncDateTime))
                                             End If
                                             Await cmdup.ExecuteNonQueryAsync
                                         Catch ex As Exception
@@ -204,7 +209,7 @@ Public Class ReportCommentCategoryProxy : Inherits TortenixBaseProxy
                                                 cmdins.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 cmdins.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             Else
-                                                cmdins.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                                cmdins.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                                 cmdins.Parameters.AddWithValue("@LastSyncDateTime",
                                                                                String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ReportCommentCategoryModel.LastSyncDateTime))
                                             End If
@@ -213,7 +218,7 @@ Public Class ReportCommentCategoryProxy : Inherits TortenixBaseProxy
                                             reply.Success = False
                                             reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                             reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdins)
-                                            Exit For
+                                            Return reply
                                         End Try
                                     End If
                                 Next
@@ -221,6 +226,7 @@ Public Class ReportCommentCategoryProxy : Inherits TortenixBaseProxy
                                 reply.Success = False
                                 reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                 reply.ErrorContext.AdditionalInformation = "Connection String : " & scnn.Connection.ConnectionString
+                                Return reply
                             End Try
                         End Using
                     End Using
