@@ -62,7 +62,12 @@ Public Class ReportCommentProxy
 
 				Dim CreateStatements = ReportCommentModel.GetCreateSQLite(Me.UseMasterDatabase)
 				For Each SQL As String In CreateStatements
-					LocalDatabase.ExecuteLocalSQL(SQL, DB.Connection)
+					Dim CreateSQLResult = LocalDatabase.ExecuteLocalSQL(SQL, DB.Connection)
+					If CreateSQLResult.Success = False Then
+						OkContext.Success = False
+						OkContext.ErrorContext = CreateSQLResult.ErrorContext
+						Return OkContext
+					End If
 				Next
 				OkContext.ReplyObject = False
 			End If
@@ -152,7 +157,7 @@ Public Class ReportCommentProxy
 								UpdCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 							Else
 								UpdCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-								UpdCmd.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+								UpdCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
 							End If
 							Await UpdCmd.ExecuteNonQueryAsync
 
@@ -168,7 +173,7 @@ Public Class ReportCommentProxy
 								InsCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 								InsCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 							Else
-								InsCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+								InsCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 								InsCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
 							End If
 							Await InsCmd.ExecuteNonQueryAsync
@@ -179,6 +184,7 @@ Public Class ReportCommentProxy
 					Reply.Success = False
 					Reply.ErrorContext = GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
 					Reply.ErrorContext.AdditionalInformation = "Connection String : " & DB.Connection.ConnectionString
+					Return Reply
 				End Try
 				Trans.Commit()
 			End Using
@@ -352,7 +358,7 @@ Public Class ReportCommentProxy
 	End Function
 
 	Public Async Function GetReportCommentModelListByReportCommentCategoryAsync(ReportCommentCategory As Guid) As Task(Of ServerModelListReplyContext(Of ReportCommentModel))
-		Dim urlparams As String = $"ReportCommentCategory={ReportCommentCategory}		"
+		Dim urlparams As String = $"ReportCommentCategory={ReportCommentCategory}"
 		Return Await Me.GetModelListAsync(Of ReportCommentModel)("ReportComment/GetReportCommentModelListByReportCommentCategory", urlparams).ConfigureAwait(False)
 	End Function
 
