@@ -71,7 +71,12 @@ Public Class ReportDisciplineCommentProxy
                 ' table must follow the one that creates it.
                 Dim sqlList As List(Of String) = ReportDisciplineCommentModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sql In sqlList
-                    LocalDatabase.ExecuteLocalSQL(sql, ldc.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, ldc.Connection)
+                    If Not createReply.Success Then
+                        rc.Success = False
+                        rc.ErrorContext = createReply.ErrorContext
+                        Return rc
+                    End If
                 Next
                 rc.ReplyObject = False
             End If
@@ -183,7 +188,7 @@ Public Class ReportDisciplineCommentProxy
                                                 cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                             Else
                                                 cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", mdl.LastSyncDateTime)
+                                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{mdl.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                             End If
                                             Await cmdUpdate.ExecuteNonQueryAsync
                                         Catch ex As Exception
@@ -214,10 +219,9 @@ Public Class ReportDisciplineCommentProxy
                                             rc.Success = False
                                             rc.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                             rc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
-                                            ' An insert failure leaves the loop instead of
-                                            ' returning. Commit below still runs, so rows written
-                                            ' before the failing one are kept.
-                                            Exit For
+                                            ' An insert failure returns before the Commit, so rows
+                                            ' written before the failing one are rolled back.
+                                            Return rc
                                         End Try
                                     End If
                                 Next
@@ -225,11 +229,12 @@ Public Class ReportDisciplineCommentProxy
                         End Using
                     End Using
                 Catch ex As Exception
-                    ' An error outside the per-row handlers also falls through to Commit, not to a
-                    ' rollback.
+                    ' An error outside the per-row handlers also returns before Commit, so the batch
+                    ' is rolled back.
                     rc.Success = False
                     rc.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                     rc.ErrorContext.AdditionalInformation = "Connection String : " & dc.Connection.ConnectionString
+                    Return rc
                 End Try
 
 
@@ -438,12 +443,12 @@ Public Class ReportDisciplineCommentProxy
     End Function
 
     Public Async Function GetReportDisciplineCommentModelListByReportCommentAsync(ReportComment As Guid) As Task(Of ServerModelListReplyContext(Of ReportDisciplineCommentModel))
-        Dim Params As String = $"ReportComment={ReportComment}" & vbTab & vbTab
+        Dim Params As String = $"ReportComment={ReportComment}"
         Return Await GetModelListAsync(Of ReportDisciplineCommentModel)("ReportDisciplineComment/GetReportDisciplineCommentModelListByReportComment", Params).ConfigureAwait(False)
     End Function
 
     Public Async Function GetReportDisciplineCommentModelListByReportDisciplineAsync(ReportDiscipline As Guid) As Task(Of ServerModelListReplyContext(Of ReportDisciplineCommentModel))
-        Dim Params As String = $"ReportDiscipline={ReportDiscipline}" & vbTab & vbTab
+        Dim Params As String = $"ReportDiscipline={ReportDiscipline}"
         Return Await GetModelListAsync(Of ReportDisciplineCommentModel)("ReportDisciplineComment/GetReportDisciplineCommentModelListByReportDiscipline", Params).ConfigureAwait(False)
     End Function
 
