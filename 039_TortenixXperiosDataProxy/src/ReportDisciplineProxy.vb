@@ -87,11 +87,15 @@ Public Class ReportDisciplineProxy
                 Dim createScripts = ReportDisciplineModel.GetCreateSQLite(UseMasterDatabase)
 
                 For Each createScript In createScripts
-                    LocalDatabase.ExecuteLocalSQL(createScript, db.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(createScript, db.Connection)
+                    If createReply.Success = False Then
+                        rc.Success = False
+                        rc.ErrorContext = createReply.ErrorContext
+                        Return rc
+                    End If
                 Next
 
-                ' Set only when the table was created here. The create scripts' results do not
-                ' affect this value.
+                ' Set only when the table was created here.
                 rc.ReplyObject = False
 
             End If
@@ -148,9 +152,8 @@ Public Class ReportDisciplineProxy
 
         Using db As New DatabaseConnection
 
-            ' A failed existence check or update returns before Commit, so disposing the
-            ' transaction keeps no row of the batch. A failed insert leaves the loop through
-            ' Exit For, and the rows written before it are committed.
+            ' A failed existence check, update or insert returns before Commit, so disposing
+            ' the transaction keeps no row of the batch.
             Using tx As SqliteTransaction = db.Connection.BeginTransaction(True)
 
                 ' The three commands are built once and reused for every model. Their
@@ -214,7 +217,7 @@ Public Class ReportDisciplineProxy
                                     cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{model.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
                                 Dim i = Await cmdUpdate.ExecuteNonQueryAsync
@@ -242,7 +245,7 @@ Public Class ReportDisciplineProxy
                                     cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{model.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
@@ -253,7 +256,7 @@ Public Class ReportDisciplineProxy
                                 rc.Success = False
                                 rc.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 rc.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(cmdInsert)
-                                Exit For
+                                Return rc
 
                             End Try
 
@@ -265,6 +268,7 @@ Public Class ReportDisciplineProxy
                     rc.Success = False
                     rc.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     rc.ErrorContext.AdditionalInformation = $"Connection String : {db.Connection.ConnectionString}"
+                    Return rc
 
                 End Try
 
