@@ -97,8 +97,12 @@ Partial Public Class ReportDisciplineTechniqueProxy
                 Dim SQL As List(Of String) = ReportDisciplineTechniqueModel.GetCreateSQLite(UseMasterDatabase)
 
                 For Each sql_statement In SQL
-                    'Whatever the outcome we do not care right now.
-                    LocalDatabase.ExecuteLocalSQL(sql_statement, db.Connection)
+                    Dim createResponse = LocalDatabase.ExecuteLocalSQL(sql_statement, db.Connection)
+                    If createResponse.Success = False Then
+                        RC.Success = False
+                        RC.ErrorContext = createResponse.ErrorContext
+                        Return RC
+                    End If
                 Next
 
                 'Everything has to be refreshed meaning the server table connection needs to be clear
@@ -228,7 +232,7 @@ Partial Public Class ReportDisciplineTechniqueProxy
                                     cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", rec.LastSyncDateTime)
+                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{rec.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await cmdUpdate.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -251,7 +255,7 @@ Partial Public Class ReportDisciplineTechniqueProxy
                                     cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{rec.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await cmdInsert.ExecuteNonQueryAsync
@@ -259,7 +263,7 @@ Partial Public Class ReportDisciplineTechniqueProxy
                                 RC.Success = False
                                 RC.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                 RC.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
-                                Exit For
+                                Return RC
                             End Try
                         End If
                     Next
@@ -267,6 +271,7 @@ Partial Public Class ReportDisciplineTechniqueProxy
                     RC.Success = False
                     RC.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                     RC.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
+                    Return RC
                 End Try
                 trans.Commit()
             End Using
@@ -482,7 +487,7 @@ Partial Public Class ReportDisciplineTechniqueProxy
 
     Public Async Function [GetReportDisciplineTechniqueModelListByReportDisciplineAsync](ReportDiscipline As Guid) As Task(Of ServerModelListReplyContext(Of ReportDisciplineTechniqueModel))
 
-        Dim Params As String = $"ReportDiscipline={ReportDiscipline}		"
+        Dim Params As String = $"ReportDiscipline={ReportDiscipline}"
         Dim RC = Await GetModelListAsync(Of ReportDisciplineTechniqueModel)("ReportDisciplineTechnique/GetReportDisciplineTechniqueModelListByReportDiscipline", Params).ConfigureAwait(False)
         Return RC
 
@@ -490,7 +495,7 @@ Partial Public Class ReportDisciplineTechniqueProxy
 
     Public Async Function [GetReportDisciplineTechniqueModelListByReportTechniqueAsync](ReportTechnique As Guid) As Task(Of ServerModelListReplyContext(Of ReportDisciplineTechniqueModel))
 
-        Dim Params As String = $"ReportTechnique={ReportTechnique}		"
+        Dim Params As String = $"ReportTechnique={ReportTechnique}"
         Dim RC = Await GetModelListAsync(Of ReportDisciplineTechniqueModel)("ReportDisciplineTechnique/GetReportDisciplineTechniqueModelListByReportTechnique", Params).ConfigureAwait(False)
         Return RC
 
