@@ -79,8 +79,13 @@ Partial Public Class ReportLevelProxy
                 Dim sqlList As List(Of String) = ReportLevelModel.GetCreateSQLite(Me.UseMasterDatabase)
                 ' Process the list of SQL commands
                 For Each sqlCmd As String In sqlList
-                    ' Execute the command and disregard the result
-                    LocalDatabase.ExecuteLocalSQL(sqlCmd, db.Connection)
+                    ' Execute the command and return on failure
+                    Dim createResult As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sqlCmd, db.Connection)
+                    If createResult.Success = False Then
+                        result.Success = False
+                        result.ErrorContext = createResult.ErrorContext
+                        Return result
+                    End If
                 Next
                 ' Return false as we've had to amend the database structure
                 result.ReplyObject = False
@@ -180,7 +185,7 @@ Partial Public Class ReportLevelProxy
                                     Update.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     Update.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    Update.Parameters.AddWithValue("@LastSyncDateTime", u.LastSyncDateTime)
+                                    Update.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", u.LastSyncDateTime))
                                 End If
                                 Await Update.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -203,7 +208,7 @@ Partial Public Class ReportLevelProxy
                                     Insert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     Insert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    Insert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    Insert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     Insert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", u.LastSyncDateTime))
                                 End If
                                 Await Insert.ExecuteNonQueryAsync()
@@ -211,7 +216,7 @@ Partial Public Class ReportLevelProxy
                                 result.Success = False
                                 result.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 result.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(Insert)
-                                Exit For
+                                Return result
                             End Try
                         End If
                     Next
@@ -219,6 +224,7 @@ Partial Public Class ReportLevelProxy
                     result.Success = False
                     result.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     result.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
+                    Return result
                 End Try
                 CurrentTransaction.Commit()
             End Using
