@@ -63,7 +63,12 @@ Public Class ReportPeriodProxy
                 '' Now create the table
                 Dim arSQL As List(Of String) = ReportPeriodModel.GetCreateSQLite(UseMasterDatabase)
                 For Each strSQL As String In arSQL
-                    LocalDatabase.ExecuteLocalSQL(strSQL, dbCon.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(strSQL, dbCon.Connection)
+                    If Not createReply.Success Then
+                        sroReply.Success = False
+                        sroReply.ErrorContext = createReply.ErrorContext
+                        Return sroReply
+                    End If
                 Next
                 ' False tells the caller the table was just created and holds no cached rows. True
                 ' means the existing table was kept.
@@ -240,7 +245,7 @@ Public Class ReportPeriodProxy
                                     sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     sqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                    sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
 
                                 Await sqlUpdate.ExecuteNonQueryAsync()
@@ -274,7 +279,7 @@ Public Class ReportPeriodProxy
                                 sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
                                 sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                             Else
-                                sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                             End If
 
@@ -283,20 +288,19 @@ Public Class ReportPeriodProxy
                             sroReply.Success = False
                             sroReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
                             sroReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlInsert)
-                            ' An insert failure only leaves the loop, so the Commit below still
-                            ' runs and keeps every row written earlier in this batch. A select or
-                            ' update failure returns from inside the Using blocks instead, and
-                            ' disposing an uncommitted SqliteTransaction rolls the whole batch
-                            ' back.
-                            Exit For
+                            ' Like a select or update failure, an insert failure returns from
+                            ' inside the Using blocks, and disposing an uncommitted
+                            ' SqliteTransaction rolls the whole batch back.
+                            Return sroReply
                         End Try
                     Next m
                 Catch ex As Exception
                     ' Failures outside the per-statement handlers are reported with the connection
-                    ' string. The Commit below still runs afterwards.
+                    ' string, and the batch is rolled back.
                     sroReply.Success = False
                     sroReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
                     sroReply.ErrorContext.AdditionalInformation = "Connection String : " & dbCon.Connection.ConnectionString
+                    Return sroReply
                 End Try
 
                 ' Commit the changes to the database.
@@ -539,7 +543,7 @@ Public Class ReportPeriodProxy
 
     '' Interact with the API Service Layer
     Public Async Function GetReportPeriodModelListByServiceTypeAsync(ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of ReportPeriodModel))
-        Dim strParam As String = $"ServiceType={ServiceType}		"
+        Dim strParam As String = $"ServiceType={ServiceType}"
         Dim sroReply As ServerModelListReplyContext(Of ReportPeriodModel) = Await Me.GetModelListAsync(Of ReportPeriodModel)("ReportPeriod/GetReportPeriodModelListByServiceType", strParam).ConfigureAwait(False)
         Return sroReply
     End Function
