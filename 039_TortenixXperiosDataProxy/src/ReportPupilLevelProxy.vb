@@ -73,7 +73,12 @@ Public Class ReportPupilLevelProxy
                 ' GetCreateSQLite may return several statements, which run here in the order
                 ' given.
                 For Each q In createSQL
-                    LocalDatabase.ExecuteLocalSQL(q, dbconn.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(q, dbconn.Connection)
+                    If createReply.Success = False Then
+                        reply.Success = createReply.Success
+                        reply.ErrorContext = createReply.ErrorContext
+                        Return reply
+                    End If
                 Next
                 reply.ReplyObject = False
             End If
@@ -249,7 +254,7 @@ Public Class ReportPupilLevelProxy
                                 updateSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                             Else
                                 updateSQL.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                updateSQL.Parameters.AddWithValue("@LastSyncDateTime", pupilLevelModel.LastSyncDateTime)
+                                updateSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{pupilLevelModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                             End If
                             Await updateSQL.ExecuteNonQueryAsync()
                             ' Jumps past the insert so an updated record is never inserted as
@@ -276,7 +281,7 @@ insert:
                                 insertSQL.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 insertSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                             Else
-                                insertSQL.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                insertSQL.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 insertSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{pupilLevelModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                             End If
 
@@ -286,7 +291,7 @@ insert:
                             _sr.Success = False
                             _sr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                             _sr.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertSQL)
-                            Exit For
+                            Return _sr
                         End Try
 NextRecord:
                     Next
@@ -294,6 +299,7 @@ NextRecord:
                     _sr.Success = False
                     _sr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     _sr.ErrorContext.AdditionalInformation = "Connection String : " & dbconn.Connection.ConnectionString
+                    Return _sr
                 End Try
 
                 dbTransaction.Commit()
@@ -528,15 +534,15 @@ skip:
     End Function
 
     Async Function GetReportPupilLevelModelListByReportLevelAsync(ReportLevel As Guid) As Task(Of ServerModelListReplyContext(Of ReportPupilLevelModel))
-        Dim urlParameters = $"ReportLevel={ReportLevel}{vbTab}{vbTab}"
+        Dim urlParameters = $"ReportLevel={ReportLevel}"
         Return Await Me.GetModelListAsync(Of ReportPupilLevelModel)("ReportPupilLevel/GetReportPupilLevelModelListByReportLevel", urlParameters).ConfigureAwait(False)
     End Function
     Async Function GetReportPupilLevelModelListByReportPupilAsync(ReportPupil As Guid) As Task(Of ServerModelListReplyContext(Of ReportPupilLevelModel))
-        Dim urlParameters = $"ReportPupil={ReportPupil}{vbTab}{vbTab}"
+        Dim urlParameters = $"ReportPupil={ReportPupil}"
         Return Await Me.GetModelListAsync(Of ReportPupilLevelModel)("ReportPupilLevel/GetReportPupilLevelModelListByReportPupil", urlParameters).ConfigureAwait(False)
     End Function
     Async Function GetReportPupilLevelModelListByReportTechniqueAsync(ReportTechnique As Guid) As Task(Of ServerModelListReplyContext(Of ReportPupilLevelModel))
-        Dim urlParameters = $"ReportTechnique={ReportTechnique}{vbTab}{vbTab}"
+        Dim urlParameters = $"ReportTechnique={ReportTechnique}"
         Return Await Me.GetModelListAsync(Of ReportPupilLevelModel)("ReportPupilLevel/GetReportPupilLevelModelListByReportTechnique", urlParameters).ConfigureAwait(False)
     End Function
 
