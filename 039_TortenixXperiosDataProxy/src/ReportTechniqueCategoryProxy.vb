@@ -68,7 +68,12 @@ Partial Public Class ReportTechniqueCategoryProxy
                 Dim Create As List(Of String) = ReportTechniqueCategoryModel.GetCreateSQLite(Me.UseMasterDatabase)
 
                 For Each line In Create
-                    LocalDatabase.ExecuteLocalSQL(line, db.Connection)
+                    ExecuteReply = LocalDatabase.ExecuteLocalSQL(line, db.Connection)
+                    If Not ExecuteReply.Success Then
+                        reply.Success = False
+                        reply.ErrorContext = ExecuteReply.ErrorContext
+                        Return reply
+                    End If
                 Next
                 ' False tells the caller the table was just created and holds no rows. True means
                 ' it was already current.
@@ -167,7 +172,7 @@ Partial Public Class ReportTechniqueCategoryProxy
                                 UpdateSqlCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                             Else
                                 UpdateSqlCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                UpdateSqlCommand.Parameters.AddWithValue("@LastSyncDateTime", ReportTechniqueCategoryModel.LastSyncDateTime)
+                                UpdateSqlCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ReportTechniqueCategoryModel.LastSyncDateTime))
                             End If
                             Await UpdateSqlCommand.ExecuteNonQueryAsync
 
@@ -191,7 +196,7 @@ Partial Public Class ReportTechniqueCategoryProxy
                                 insertSQLCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 insertSQLCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                             Else
-                                insertSQLCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                insertSQLCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 insertSQLCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ReportTechniqueCategoryModel.LastSyncDateTime))
                             End If
                             Await insertSQLCmd.ExecuteNonQueryAsync
@@ -199,7 +204,7 @@ Partial Public Class ReportTechniqueCategoryProxy
                             reply.Success = False
                             reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                             reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertSQLCmd)
-                            Exit For
+                            Return reply
                         End Try
                     End If
 
@@ -208,6 +213,7 @@ Partial Public Class ReportTechniqueCategoryProxy
                 reply.Success = False
                 reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 reply.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
+                Return reply
             End Try
             tran.Commit()
         End Using
