@@ -68,7 +68,12 @@ Partial Public Class ReportTechniqueLevelProxy
                 End If
                 CreateSQLs = ReportTechniqueLevelModel.GetCreateSQLite(UseMasterDatabase)
                 For Each cSql As String In CreateSQLs
-                    LocalDatabase.ExecuteLocalSQL(cSql, cn.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(cSql, cn.Connection)
+                    If CreateReply.Success = False Then
+                        reply.Success = False
+                        reply.ErrorContext = CreateReply.ErrorContext
+                        Return reply
+                    End If
                 Next
                 ' False signals that the table is new, not an error; Success stays True.
                 reply.ReplyObject = False
@@ -167,7 +172,7 @@ Partial Public Class ReportTechniqueLevelProxy
                                                 LocalCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             Else
                                                 LocalCommandUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                                LocalCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                                LocalCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                             End If
                                             Await LocalCommandUpdate.ExecuteNonQueryAsync
                                         Catch ex As Exception
@@ -189,7 +194,7 @@ Partial Public Class ReportTechniqueLevelProxy
                                                 LocalCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 LocalCommandInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             Else
-                                                LocalCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                                LocalCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                                 LocalCommandInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                             End If
                                             Await LocalCommandInsert.ExecuteNonQueryAsync
@@ -197,7 +202,7 @@ Partial Public Class ReportTechniqueLevelProxy
                                             reply.Success = False
                                             reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(LocalCommandInsert)
-                                            Exit For
+                                            Return reply
                                         End Try
                                     End If
                                 Next
@@ -205,6 +210,7 @@ Partial Public Class ReportTechniqueLevelProxy
                                 reply.Success = False
                                 reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 reply.ErrorContext.AdditionalInformation = "Connection String : " & cn.Connection.ConnectionString
+                                Return reply
                             End Try
                         End Using
                     End Using
@@ -409,7 +415,7 @@ Partial Public Class ReportTechniqueLevelProxy
     Public Async Function GetReportTechniqueLevelModelListByReportLevelAsync(ReportLevel As Guid) As Task(Of ServerModelListReplyContext(Of ReportTechniqueLevelModel))
         Dim reply As ServerModelListReplyContext(Of ReportTechniqueLevelModel)
 
-        Dim parameters As String = $"ReportLevel={ReportLevel}{vbTab}{vbTab}"
+        Dim parameters As String = $"ReportLevel={ReportLevel}"
         reply = Await GetModelListAsync(Of ReportTechniqueLevelModel)("ReportTechniqueLevel/GetReportTechniqueLevelModelListByReportLevel", parameters).ConfigureAwait(False)
 
         Return reply
@@ -418,7 +424,7 @@ Partial Public Class ReportTechniqueLevelProxy
     Public Async Function GetReportTechniqueLevelModelListByReportTechniqueAsync(ReportTechnique As Guid) As Task(Of ServerModelListReplyContext(Of ReportTechniqueLevelModel))
         Dim reply As ServerModelListReplyContext(Of ReportTechniqueLevelModel)
 
-        Dim parameters As String = $"ReportTechnique={ReportTechnique}{vbTab}{vbTab}"
+        Dim parameters As String = $"ReportTechnique={ReportTechnique}"
         reply = Await GetModelListAsync(Of ReportTechniqueLevelModel)("ReportTechniqueLevel/GetReportTechniqueLevelModelListByReportTechnique", parameters).ConfigureAwait(False)
 
         Return reply
