@@ -79,7 +79,12 @@ Public Class ReportTechniqueProxy
 
 				'Create Table
 				For Each CommandString As String In ReportTechniqueModel.GetCreateSQLite(Me.UseMasterDatabase)
-					LocalDatabase.ExecuteLocalSQL(CommandString, conn.Connection)
+					Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(CommandString, conn.Connection)
+					If Not createReply.Success Then
+						rc.Success = False
+						rc.ErrorContext = createReply.ErrorContext
+						Return rc
+					End If
 				Next
 				' ReplyObject False tells the caller the table was just created and holds no rows;
 				' True means it already existed at the current version.
@@ -208,7 +213,7 @@ Public Class ReportTechniqueProxy
 									cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
 								Else
 									cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-									cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+									cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{model.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 								End If
 								Await cmdUpdate.ExecuteNonQueryAsync
 							Catch ex As Exception
@@ -229,7 +234,7 @@ Public Class ReportTechniqueProxy
 									cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 									cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
 								Else
-									cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+									cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
 									cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{model.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 
 								End If
@@ -238,9 +243,9 @@ Public Class ReportTechniqueProxy
 								rc.Success = False
 								rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 								rc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
-								' Exit For leaves the loop and still reaches Commit below, so rows
-								' written before this one are kept.
-								Exit For
+								' Returning before the Commit rolls back the rows written before
+								' this one.
+								Return rc
 							End Try
 
 						End If
@@ -249,9 +254,8 @@ Public Class ReportTechniqueProxy
 					rc.Success = False
 					rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 					rc.ErrorContext.AdditionalInformation = $"Connection String : {conn.Connection.ConnectionString}"
+					Return rc
 				End Try
-				' Commit also runs after the outer Catch, so rows already written stay even when
-				' rc reports failure.
 				trn.Commit()
 			End Using
 		End Using
@@ -471,7 +475,7 @@ Public Class ReportTechniqueProxy
 	End Function
 
 	Public Async Function GetReportTechniqueModelListByReportTechniqueCategoryAsync(ReportTechniqueCategory As Guid, ReportTechniqueDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ReportTechniqueModel))
-		Dim Predicate As String = $"ReportTechniqueCategory={ReportTechniqueCategory}&ReportTechniqueDependantsMask={ReportTechniqueDependantsMask}		"
+		Dim Predicate As String = $"ReportTechniqueCategory={ReportTechniqueCategory}&ReportTechniqueDependantsMask={ReportTechniqueDependantsMask}"
 		Return Await GetModelListAsync(Of ReportTechniqueModel)("ReportTechnique/GetReportTechniqueModelListByReportTechniqueCategory", Predicate).ConfigureAwait(False)
 	End Function
 
