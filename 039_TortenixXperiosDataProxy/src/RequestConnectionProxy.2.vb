@@ -8,10 +8,9 @@ Partial Public Class RequestConnectionProxy
     ''' 获取request关系列表
     ''' </summary>
     Public Async Function GetRequestConnectionModelListByRelationshipTypeAsync(RelationshipType As Guid) As Task(Of ServerModelListReplyContext(Of RequestConnectionModel))
-        ' The parameter string is the field name, "=", the Guid in its default hyphenated form,
-        ' then two tab characters; every lookup below uses this same shape, so keep the trailing
-        ' tabs identical when adding a filter.
-        Dim param As String = $"RelationshipType={RelationshipType}{vbTab}{vbTab}"
+        ' The parameter string is the field name, "=", the Guid in its default hyphenated form;
+        ' every lookup below uses this same shape.
+        Dim param As String = $"RelationshipType={RelationshipType}"
         ' The route name must match the field name written into the parameter string above.
         Return Await GetModelListAsync(Of RequestConnectionModel)("RequestConnection/GetRequestConnectionModelListByRelationshipType", param).ConfigureAwait(False)
     End Function
@@ -20,7 +19,7 @@ Partial Public Class RequestConnectionProxy
     ''' 获取Request关系列表
     ''' </summary>
     Public Async Function GetRequestConnectionModelListByHireRemissionAsync(HireRemission As Guid) As Task(Of ServerModelListReplyContext(Of RequestConnectionModel))
-        Dim param As String = $"HireRemission={HireRemission}{vbTab}{vbTab}"
+        Dim param As String = $"HireRemission={HireRemission}"
         Return Await GetModelListAsync(Of RequestConnectionModel)("RequestConnection/GetRequestConnectionModelListByHireRemission", param).ConfigureAwait(False)
     End Function
 
@@ -28,7 +27,7 @@ Partial Public Class RequestConnectionProxy
     ''' 获取Request关系列表
     ''' </summary>
     Public Async Function GetRequestConnectionModelListByResourceGroupAsync(ResourceGroup As Guid) As Task(Of ServerModelListReplyContext(Of RequestConnectionModel))
-        Dim param As String = $"ResourceGroup={ResourceGroup}{vbTab}{vbTab}"
+        Dim param As String = $"ResourceGroup={ResourceGroup}"
         Return Await GetModelListAsync(Of RequestConnectionModel)("RequestConnection/GetRequestConnectionModelListByResourceGroup", param).ConfigureAwait(False)
     End Function
 
@@ -36,7 +35,7 @@ Partial Public Class RequestConnectionProxy
     ''' 获取Request关系列表
     ''' </summary>
     Public Async Function GetRequestConnectionModelListByResourceTypeAsync(ResourceType As Guid) As Task(Of ServerModelListReplyContext(Of RequestConnectionModel))
-        Dim param As String = $"ResourceType={ResourceType}{vbTab}{vbTab}"
+        Dim param As String = $"ResourceType={ResourceType}"
         Return Await GetModelListAsync(Of RequestConnectionModel)("RequestConnection/GetRequestConnectionModelListByResourceType", param).ConfigureAwait(False)
     End Function
 
@@ -44,7 +43,7 @@ Partial Public Class RequestConnectionProxy
     ''' 获取Request关系列表
     ''' </summary>
     Public Async Function GetRequestConnectionModelListBySchoolIDAsync(SchoolID As Guid) As Task(Of ServerModelListReplyContext(Of RequestConnectionModel))
-        Dim param As String = $"SchoolID={SchoolID}{vbTab}{vbTab}"
+        Dim param As String = $"SchoolID={SchoolID}"
         Return Await GetModelListAsync(Of RequestConnectionModel)("RequestConnection/GetRequestConnectionModelListBySchoolID", param).ConfigureAwait(False)
     End Function
 
@@ -53,7 +52,7 @@ Partial Public Class RequestConnectionProxy
     ''' </summary>
     ''' <param name="TeacherID">教师ID</param>
     Public Async Function GetRequestConnectionModelListByTeacherIDAsync(TeacherID As Guid) As Task(Of ServerModelListReplyContext(Of RequestConnectionModel))
-        Dim param As String = $"TeacherID={TeacherID}{vbTab}{vbTab}"
+        Dim param As String = $"TeacherID={TeacherID}"
         Return Await GetModelListAsync(Of RequestConnectionModel)("RequestConnection/GetRequestConnectionModelListByTeacherID", param).ConfigureAwait(False)
     End Function
 
