@@ -60,7 +60,7 @@ Partial Public Class RequestConnectionProxy
 
     Public Async Function UpdateRequestConnectionToSyncAsync(RecordInSync As Boolean, RequestConnectionModel As RequestConnectionModel) As Task(Of ServerReplyContext)
         ' Wraps the single model in a one-item list so it goes through the list call.
-        Return Await UpdateRequestConnectionListToSyncAsync(RecordInSync, New List(Of RequestConnectionModel) From {RequestConnectionModel})
+        Return Await UpdateRequestConnectionListToSyncAsync(RecordInSync, New List(Of RequestConnectionModel) From {RequestConnectionModel}).ConfigureAwait(False)
     End Function
 
 End Class
