@@ -173,7 +173,7 @@ Partial Public Class RequestConnectionProxy
                                     cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", listrequestconnectionModel.LastSyncDateTime)
+                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{listrequestconnectionModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
                                 ' A zero-row update raises no error here. The row existed at the
@@ -273,7 +273,7 @@ Partial Public Class RequestConnectionProxy
                                     cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{listrequestconnectionModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
@@ -284,7 +284,7 @@ Partial Public Class RequestConnectionProxy
                                 Context.Success = False
                                 Context.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 Context.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
-                                Exit For
+                                Return Context
 
                             End Try
 
@@ -299,6 +299,7 @@ Partial Public Class RequestConnectionProxy
                     Context.Success = False
                     Context.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     Context.ErrorContext.AdditionalInformation = $"Connection String : {Connection.Connection.ConnectionString}"
+                    Return Context
 
                 End Try
 
