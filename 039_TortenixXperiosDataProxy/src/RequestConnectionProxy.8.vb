@@ -18,12 +18,12 @@ Partial Public Class RequestConnectionProxy
     ''' Guid.Empty is not rejected and is sent like any other ID.
     ''' </summary>
     Public Async Function GetRequestConnectionModelListByActivityPlanAsync(ByVal ActivityPlan As System.Guid) As Task(Of ServerModelListReplyContext(Of RequestConnectionModel))
-        Dim Params As String = String.Format("ActivityPlan={0}		", ActivityPlan)
+        Dim Params As String = String.Format("ActivityPlan={0}", ActivityPlan)
         Return Await Me.GetModelListAsync(Of RequestConnectionModel)("RequestConnection/GetRequestConnectionModelListByActivityPlan", Params).ConfigureAwait(False)
     End Function
 
     Public Async Function GetRequestConnectionModelListByContactIDAsync(ByVal ContactID As System.Guid) As Task(Of ServerModelListReplyContext(Of RequestConnectionModel))
-        Dim Params As String = String.Format("ContactID={0}		", ContactID)
+        Dim Params As String = String.Format("ContactID={0}", ContactID)
         Return Await Me.GetModelListAsync(Of RequestConnectionModel)("RequestConnection/GetRequestConnectionModelListByContactID", Params).ConfigureAwait(False)
     End Function
 
