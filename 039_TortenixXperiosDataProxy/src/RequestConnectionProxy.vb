@@ -82,7 +82,12 @@ Partial Public Class RequestConnectionProxy
                 Dim SQLLst As List(Of String) = RequestConnectionModel.GetCreateSQLite(Me.UseMasterDatabase)
 
                 For Each SQL In SQLLst
-                    LocalDatabase.ExecuteLocalSQL(SQL, db.Connection)
+                    Dim CreateResult As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQL, db.Connection)
+                    If CreateResult.Success = False Then
+                        rep.Success = False
+                        rep.ErrorContext = CreateResult.ErrorContext
+                        Return rep
+                    End If
                 Next
 
                 ' False tells the caller the table was just created or recreated and holds no
@@ -176,7 +181,7 @@ Partial Public Class RequestConnectionProxy
         Dim Parameters As String
         Dim Rep As ServerModelListReplyContext(Of RequestConnectionModel)
 
-        Parameters = String.Format("EthnicGroup={0}		", EthnicGroup)
+        Parameters = String.Format("EthnicGroup={0}", EthnicGroup)
 
         Rep = Await GetModelListAsync(Of RequestConnectionModel)("RequestConnection/GetRequestConnectionModelListByEthnicGroup", Parameters).ConfigureAwait(False)
 
@@ -189,7 +194,7 @@ Partial Public Class RequestConnectionProxy
         Dim Parameters As String
         Dim Rep As ServerModelListReplyContext(Of RequestConnectionModel)
 
-        Parameters = String.Format("Gender={0}		", Gender)
+        Parameters = String.Format("Gender={0}", Gender)
 
         Rep = Await GetModelListAsync(Of RequestConnectionModel)("RequestConnection/GetRequestConnectionModelListByGender", Parameters).ConfigureAwait(False)
 
@@ -202,7 +207,7 @@ Partial Public Class RequestConnectionProxy
         Dim Parameters As String
         Dim Rep As ServerModelListReplyContext(Of RequestConnectionModel)
 
-        Parameters = String.Format("PupilID={0}		", PupilID)
+        Parameters = String.Format("PupilID={0}", PupilID)
 
         Rep = Await GetModelListAsync(Of RequestConnectionModel)("RequestConnection/GetRequestConnectionModelListByPupilID", Parameters).ConfigureAwait(False)
 
