@@ -71,7 +71,12 @@ Public Class RequestConnectionRemissionEvidenceProxy
                 ' Runs each create statement in the order the model returns them.
                 Dim createSQLs = Models.RequestConnectionRemissionEvidenceModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sql In createSQLs
-                    LocalDatabase.ExecuteLocalSQL(sql, dbConn.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, dbConn.Connection)
+                    If CreateReply.Success = False Then
+                        ValidateLocalTable.Success = False
+                        ValidateLocalTable.ErrorContext = CreateReply.ErrorContext
+                        Return ValidateLocalTable
+                    End If
                 Next
 
                 ValidateLocalTable.ReplyObject = False
@@ -184,7 +189,7 @@ Public Class RequestConnectionRemissionEvidenceProxy
                                             updateRequestConnectionRemissionEvidenceCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                         Else
                                             updateRequestConnectionRemissionEvidenceCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                            updateRequestConnectionRemissionEvidenceCmd.Parameters.AddWithValue("@LastSyncDateTime", RequestConnectionRemissionEvidenceModel.LastSyncDateTime)
+                                            updateRequestConnectionRemissionEvidenceCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", RequestConnectionRemissionEvidenceModel.LastSyncDateTime))
                                         End If
                                         Await updateRequestConnectionRemissionEvidenceCmd.ExecuteNonQueryAsync()
                                     Else
@@ -200,7 +205,7 @@ Public Class RequestConnectionRemissionEvidenceProxy
                                             insertRequestConnectionRemissionEvidenceCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                             insertRequestConnectionRemissionEvidenceCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                         Else
-                                            insertRequestConnectionRemissionEvidenceCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                            insertRequestConnectionRemissionEvidenceCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             insertRequestConnectionRemissionEvidenceCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", RequestConnectionRemissionEvidenceModel.LastSyncDateTime))
                                         End If
                                         Await insertRequestConnectionRemissionEvidenceCmd.ExecuteNonQueryAsync()
@@ -419,7 +424,7 @@ Public Class RequestConnectionRemissionEvidenceProxy
 
         ' Fetches every remote record for one request connection.
         Const UrlExtension As String = "RequestConnectionRemissionEvidence/GetRequestConnectionRemissionEvidenceModelListByRequestConnectionID"
-        Dim paramString As String = String.Format("RequestConnectionID={0}" & vbTab & vbTab, RequestConnectionID)
+        Dim paramString As String = String.Format("RequestConnectionID={0}", RequestConnectionID)
         Dim retObj As ServerModelListReplyContext(Of Models.RequestConnectionRemissionEvidenceModel) = Await GetModelListAsync(Of Models.RequestConnectionRemissionEvidenceModel)(UrlExtension, paramString).ConfigureAwait(False)
         Return retObj
     End Function
