@@ -84,7 +84,12 @@ Public Class ResourceAssignmentProxy
                 End If
                 Dim Sql = ResourceAssignmentModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sqlLine In Sql
-                    LocalDatabase.ExecuteLocalSQL(sqlLine, db.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(sqlLine, db.Connection)
+                    If Not createReply.Success Then
+                        m.Success = False
+                        m.ErrorContext = createReply.ErrorContext
+                        Return m
+                    End If
                 Next
                 m.ReplyObject = False
             End If
@@ -310,7 +315,7 @@ Public Class ResourceAssignmentProxy
                                                 cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             Else
                                                 cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", item.LastSyncDateTime)
+                                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", item.LastSyncDateTime))
                                             End If
 
                                             Await cmdUpdate.ExecuteNonQueryAsync()
@@ -351,6 +356,7 @@ Public Class ResourceAssignmentProxy
                                             m.Success = False
                                             m.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod().ToString)
                                             m.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
+                                            Return m
                                         End Try
 
                                     End If
@@ -361,6 +367,7 @@ Public Class ResourceAssignmentProxy
                                 m.Success = False
                                 m.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod().ToString)
                                 m.ErrorContext.AdditionalInformation = "Connection String : " & Db.Connection.ConnectionString
+                                Return m
                             End Try
 
                         End Using
@@ -653,25 +660,24 @@ Public Class ResourceAssignmentProxy
     End Function
 
     Public Async Function GetResourceAssignmentModelListByContactIDAsync(ContactID As Guid) As Task(Of ServerModelListReplyContext(Of ResourceAssignmentModel))
-        Dim Parms = $"ContactID={ContactID}		"
+        Dim Parms = $"ContactID={ContactID}"
         Return Await GetModelListAsync(Of ResourceAssignmentModel)("ResourceAssignment/GetResourceAssignmentModelListByContactID", Parms).ConfigureAwait(False)
     End Function
 
     Public Async Function GetResourceAssignmentModelListByHireIDAsync(HireID As Guid) As Task(Of ServerModelListReplyContext(Of ResourceAssignmentModel))
-        Dim Parms = $"HireID={HireID}		"
+        Dim Parms = $"HireID={HireID}"
         Return Await GetModelListAsync(Of ResourceAssignmentModel)("ResourceAssignment/GetResourceAssignmentModelListByHireID", Parms).ConfigureAwait(False)
     End Function
 
     Public Async Function GetResourceAssignmentModelListByResourceIDAsync(ResourceID As Guid) As Task(Of ServerModelListReplyContext(Of ResourceAssignmentModel))
-        Dim Parms = $"ResourceID={ResourceID}		"
+        Dim Parms = $"ResourceID={ResourceID}"
         Return Await GetModelListAsync(Of ResourceAssignmentModel)("ResourceAssignment/GetResourceAssignmentModelListByResourceID", Parms).ConfigureAwait(False)
     End Function
 
     Public Async Function GetResourceAssignmentModelListByContactIDDateReturnedAsync(ContactID As Guid?, DateReturned As DateTime?) As Task(Of ServerModelListReplyContext(Of ResourceAssignmentModel))
-        ' The Z is literal text and no time zone conversion is applied, so the API receives the
-        ' clock of the value exactly as passed. A ContactID or DateReturned of Nothing is sent as
-        ' an empty parameter value.
-        Dim Parms = $"ContactID={ContactID}&DateReturned={If(DateReturned.HasValue, DateReturned.Value.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"), "")}"
+        ' DateReturned is converted to UTC to match the literal Z. A ContactID or DateReturned of
+        ' Nothing is sent as an empty parameter value.
+        Dim Parms = $"ContactID={ContactID}&DateReturned={If(DateReturned.HasValue, DateReturned.Value.ToUniversalTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"), "")}"
         Return Await GetModelListAsync(Of ResourceAssignmentModel)("ResourceAssignment/GetResourceAssignmentModelListByContactIDDateReturned", Parms).ConfigureAwait(False)
     End Function
 
