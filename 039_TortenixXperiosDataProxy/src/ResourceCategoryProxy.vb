@@ -104,7 +104,12 @@ Public Class ResourceCategoryProxy
                 Dim lsql As List(Of String) = ResourceCategoryModel.GetCreateSQLite(Me.UseMasterDatabase)
                 ' The statements are run in the order the model returns them.
                 For Each lstring As String In lsql
-                    LocalDatabase.ExecuteLocalSQL(lstring, Conn.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(lstring, Conn.Connection)
+                    If Not createReply.Success Then
+                        ValidateLocalTable.Success = False
+                        ValidateLocalTable.ErrorContext = createReply.ErrorContext
+                        Exit Function
+                    End If
                 Next
 
                 'set reply object to false to indicate that new table was created.
@@ -203,7 +208,7 @@ Public Class ResourceCategoryProxy
                                     sqlUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     sqlUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    sqlUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", rModel.LastSyncDateTime)
+                                    sqlUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", rModel.LastSyncDateTime))
                                 End If
                                 Await sqlUpdateCommand.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -226,7 +231,7 @@ Public Class ResourceCategoryProxy
                                     sqlCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     sqlCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    sqlCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    sqlCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     sqlCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", rModel.LastSyncDateTime))
                                 End If
                                 Await sqlCommand.ExecuteNonQueryAsync()
@@ -234,22 +239,21 @@ Public Class ResourceCategoryProxy
                                 ror.Success = False
                                 ror.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 ror.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlCommand)
-                                ' Exit For is used here rather than Return, so the commit below
-                                ' still runs: records written earlier in this call are kept, this
-                                ' record and the rest of the list are skipped, and ror reports the
-                                ' failure.
-                                Exit For
+                                ' Returning before the commit rolls back the records written
+                                ' earlier in this call, and ror reports the failure.
+                                Return ror
                             End Try
                         End If
                     Next
 
                     'passes connection string if application errors
                 Catch ex As Exception
-                    ' This catch falls through to the commit, so whatever was written before the
-                    ' exception is kept while ror reports failure.
+                    ' This catch returns before the commit, so whatever was written before the
+                    ' exception is rolled back while ror reports failure.
                     ror.Success = False
                     ror.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     ror.ErrorContext.AdditionalInformation = "Connection String : " & Conn.Connection.ConnectionString
+                    Return ror
                 End Try
 
                 'commits transaction to database
