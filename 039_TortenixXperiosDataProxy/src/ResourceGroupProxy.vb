@@ -69,7 +69,14 @@ Public Class ResourceGroupProxy
         End If
         Dim commands As List(Of String) = ResourceGroupModel.GetCreateSQLite(UseMasterDatabase)
         ' The create commands run in the order the list gives them.
-        For Each cmd As String In commands : LocalDatabase.ExecuteLocalSQL(cmd, dbc.Connection) : Next
+        For Each cmd As String In commands
+          Dim createSR As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(cmd, dbc.Connection)
+          If Not createSR.Success Then
+            sr.Success = False
+            sr.ErrorContext = createSR.ErrorContext
+            Return sr
+          End If
+        Next
         ' False tells the caller that the table has just been created and is empty, so the cache
         ' must be filled again from the server.
         sr.ReplyObject = False
@@ -227,7 +234,7 @@ Public Class ResourceGroupProxy
                         adCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                       Else
                         adCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                        adCMD.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                        adCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                       End If
                       Await adCMD.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -256,7 +263,7 @@ Public Class ResourceGroupProxy
                         inCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         inCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                       Else
-                        inCMD.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                        inCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                         inCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                       End If
                       Await inCMD.ExecuteNonQueryAsync
@@ -264,7 +271,7 @@ Public Class ResourceGroupProxy
                       sr.Success = False
                       sr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                       sr.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(inCMD)
-                      Exit For
+                      Return sr
                     End Try
                   End If
                 Next
@@ -272,6 +279,7 @@ Public Class ResourceGroupProxy
                 sr.Success = False
                 sr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 sr.ErrorContext.AdditionalInformation = "Connection String : " & dbc.Connection.ConnectionString
+                Return sr
               End Try
               svTrans.Commit()
             End Using
@@ -485,31 +493,31 @@ Public Class ResourceGroupProxy
     Return sr
   End Function
   Public Async Function GetResourceGroupModelListByActivityRateAsync(ActivityRate As Guid, ResourceGroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ResourceGroupModel))
-    Dim predicateBuilder As String = $"ActivityRate={ActivityRate}&ResourceGroupDependantsMask={ResourceGroupDependantsMask}		"
+    Dim predicateBuilder As String = $"ActivityRate={ActivityRate}&ResourceGroupDependantsMask={ResourceGroupDependantsMask}"
     Dim sr As ServerModelListReplyContext(Of ResourceGroupModel) = Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelListByActivityRate", predicateBuilder).ConfigureAwait(False)
     Return sr
   End Function
 
   Public Async Function GetResourceGroupModelListByResourceCategoryAsync(ResourceCategory As Guid, ResourceGroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ResourceGroupModel))
-    Dim predicateBuilder As String = $"ResourceCategory={ResourceCategory}&ResourceGroupDependantsMask={ResourceGroupDependantsMask}		"
+    Dim predicateBuilder As String = $"ResourceCategory={ResourceCategory}&ResourceGroupDependantsMask={ResourceGroupDependantsMask}"
     Dim sr As ServerModelListReplyContext(Of ResourceGroupModel) = Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelListByResourceCategory", predicateBuilder).ConfigureAwait(False)
     Return sr
   End Function
 
   Public Async Function GetResourceGroupModelListByLedgerCodeAsync(LedgerCode As Guid, ResourceGroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ResourceGroupModel))
-    Dim predicateBuilder As String = $"LedgerCode={LedgerCode}&ResourceGroupDependantsMask={ResourceGroupDependantsMask}		"
+    Dim predicateBuilder As String = $"LedgerCode={LedgerCode}&ResourceGroupDependantsMask={ResourceGroupDependantsMask}"
     Dim sr As ServerModelListReplyContext(Of ResourceGroupModel) = Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelListByLedgerCode", predicateBuilder).ConfigureAwait(False)
     Return sr
   End Function
 
   Public Async Function GetResourceGroupModelListByAdditionalInformationFormAsync(AdditionalInformationForm As Guid, ResourceGroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ResourceGroupModel))
-    Dim predicateBuilder As String = $"AdditionalInformationForm={AdditionalInformationForm}&ResourceGroupDependantsMask={ResourceGroupDependantsMask}		"
+    Dim predicateBuilder As String = $"AdditionalInformationForm={AdditionalInformationForm}&ResourceGroupDependantsMask={ResourceGroupDependantsMask}"
     Dim sr As ServerModelListReplyContext(Of ResourceGroupModel) = Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelListByAdditionalInformationForm", predicateBuilder).ConfigureAwait(False)
     Return sr
   End Function
 
   Public Async Function GetResourceGroupModelListByVATCodeAsync(VATCode As Guid, ResourceGroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ResourceGroupModel))
-    Dim predicateBuilder As String = $"VATCode={VATCode}&ResourceGroupDependantsMask={ResourceGroupDependantsMask}		"
+    Dim predicateBuilder As String = $"VATCode={VATCode}&ResourceGroupDependantsMask={ResourceGroupDependantsMask}"
     Dim sr As ServerModelListReplyContext(Of ResourceGroupModel) = Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelListByVATCode", predicateBuilder).ConfigureAwait(False)
     Return sr
   End Function
