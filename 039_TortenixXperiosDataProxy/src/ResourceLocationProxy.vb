@@ -65,7 +65,12 @@ Public Class ResourceLocationProxy : Inherits TortenixBaseProxy
                 'Create Table
                 Dim CreateStatements As List(Of String) = ResourceLocationModel.GetCreateSQLite(UseMasterDatabase)
                 For Each Statement In CreateStatements
-                    LocalDatabase.ExecuteLocalSQL(Statement, lconn.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(Statement, lconn.Connection)
+                    If Not CreateReply.Success Then
+                        RC.Success = False
+                        RC.ErrorContext = CreateReply.ErrorContext
+                        Return RC
+                    End If
                 Next
                 RC.ReplyObject = False
             End If
@@ -152,7 +157,7 @@ Public Class ResourceLocationProxy : Inherits TortenixBaseProxy
                                         LocalUpdCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     Else
                                         LocalUpdCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                        LocalUpdCmd.Parameters.AddWithValue("@LastSyncDateTime", ResourceLocationModel.LastSyncDateTime)
+                                        LocalUpdCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{ResourceLocationModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                     End If
                                     Try
                                         Await LocalUpdCmd.ExecuteNonQueryAsync
@@ -182,19 +187,18 @@ Public Class ResourceLocationProxy : Inherits TortenixBaseProxy
                                         LocalInCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                         LocalInCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     Else
-                                        LocalInCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                        LocalInCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                         LocalInCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{ResourceLocationModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                     End If
                                     Try
                                         Await LocalInCmd.ExecuteNonQueryAsync
                                     Catch ex As Exception
-                                        ' Exit For, unlike the Return used on the other failures,
-                                        ' still reaches Commit. Rows written before the failed
-                                        ' insert are kept while RC reports failure.
+                                        ' Like the other failures, this returns before Commit, so
+                                        ' rows written before the failed insert are rolled back.
                                         RC.Success = False
                                         RC.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                         RC.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(LocalInCmd)
-                                        Exit For
+                                        Return RC
                                     End Try
                                 End Using
                             End If
@@ -203,10 +207,9 @@ Public Class ResourceLocationProxy : Inherits TortenixBaseProxy
                         RC.Success = False
                         RC.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                         RC.ErrorContext.AdditionalInformation = $"Connection String : {lconn.Connection.ConnectionString}"
+                        Return RC
                     End Try
                 End Using
-                ' Also reached after Exit For or the outer catch, so a partial batch can be
-                ' committed alongside an error result.
                 LocalTransaction.Commit()
             End Using
         End Using
