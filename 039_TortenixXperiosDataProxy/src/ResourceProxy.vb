@@ -87,7 +87,12 @@ Public Class ResourceProxy
 
                 Dim SQL = ResourceModel.GetCreateSQLite(UseMasterDatabase)
                 For Each syncCommand In SQL
-                    LocalDatabase.ExecuteLocalSQL(syncCommand, cn.Connection)
+                    Dim createRC = LocalDatabase.ExecuteLocalSQL(syncCommand, cn.Connection)
+                    If createRC.Success = False Then
+                        rc.Success = False
+                        rc.ErrorContext = createRC.ErrorContext
+                        Return rc
+                    End If
                 Next
                 rc.ReplyObject = False 'Setting to False to force a full sync.
             End If
@@ -227,47 +232,47 @@ Public Class ResourceProxy
     ''' Prefix=R&amp;Padding=4&amp;FirstID=1&amp;Count=10.
     ''' </summary>
     Public Async Function CheckRefIDExistsAsync(Prefix As String, Padding As Integer, FirstID As Integer, Count As Integer) As Task(Of ServerModelListReplyContext(Of Resource_CheckRefIDExistsModel))
-        Dim query As String = String.Format("Prefix={0}&Padding={1}&FirstID={2}&Count={3}", Prefix, Padding, FirstID, Count)
+        Dim query As String = String.Format("Prefix={0}&Padding={1}&FirstID={2}&Count={3}", Uri.EscapeDataString(If(Prefix, "")), Padding, FirstID, Count)
         Return Await GetModelListAsync(Of Resource_CheckRefIDExistsModel)("Resource/CheckRefIDExists", query).ConfigureAwait(False)
     End Function
 
     Public Async Function GetResourceModelListByResourceLocationAsync(ResourceLocation As Guid) As Task(Of ServerModelListReplyContext(Of ResourceModel))
-        Dim query As String = String.Format("ResourceLocation={0}" & vbTab & vbTab, ResourceLocation)
+        Dim query As String = String.Format("ResourceLocation={0}", ResourceLocation)
         Return Await GetModelListAsync(Of ResourceModel)("Resource/GetResourceModelListByResourceLocation", query).ConfigureAwait(False)
     End Function
 
     Public Async Function GetResourceModelListByActivityRateAsync(ActivityRate As Guid) As Task(Of ServerModelListReplyContext(Of ResourceModel))
-        Dim query As String = String.Format("ActivityRate={0}" & vbTab & vbTab, ActivityRate)
+        Dim query As String = String.Format("ActivityRate={0}", ActivityRate)
         Return Await GetModelListAsync(Of ResourceModel)("Resource/GetResourceModelListByActivityRate", query).ConfigureAwait(False)
     End Function
 
     Public Async Function GetResourceModelListByResourceGroupAsync(ResourceGroup As Guid) As Task(Of ServerModelListReplyContext(Of ResourceModel))
-        Dim query As String = String.Format("ResourceGroup={0}" & vbTab & vbTab, ResourceGroup)
+        Dim query As String = String.Format("ResourceGroup={0}", ResourceGroup)
         Return Await GetModelListAsync(Of ResourceModel)("Resource/GetResourceModelListByResourceGroup", query).ConfigureAwait(False)
     End Function
 
     Public Async Function GetResourceModelListByResourceTypeAsync(ResourceType As Guid) As Task(Of ServerModelListReplyContext(Of ResourceModel))
-        Dim query As String = String.Format("ResourceType={0}" & vbTab & vbTab, ResourceType)
+        Dim query As String = String.Format("ResourceType={0}", ResourceType)
         Return Await GetModelListAsync(Of ResourceModel)("Resource/GetResourceModelListByResourceType", query).ConfigureAwait(False)
     End Function
 
     Public Async Function GetResourceModelListBySchoolIDAsync(SchoolID As Guid) As Task(Of ServerModelListReplyContext(Of ResourceModel))
-        Dim query As String = String.Format("SchoolID={0}" & vbTab & vbTab, SchoolID)
+        Dim query As String = String.Format("SchoolID={0}", SchoolID)
         Return Await GetModelListAsync(Of ResourceModel)("Resource/GetResourceModelListBySchoolID", query).ConfigureAwait(False)
     End Function
 
     Public Async Function GetResourceModelListByTeacherIDAsync(TeacherID As Guid) As Task(Of ServerModelListReplyContext(Of ResourceModel))
-        Dim query As String = String.Format("TeacherID={0}" & vbTab & vbTab, TeacherID)
+        Dim query As String = String.Format("TeacherID={0}", TeacherID)
         Return Await GetModelListAsync(Of ResourceModel)("Resource/GetResourceModelListByTeacherID", query).ConfigureAwait(False)
     End Function
 
     Public Async Function GetResourceModelListByRefIDAsync(RefID As String) As Task(Of ServerModelListReplyContext(Of ResourceModel))
-        Dim query As String = String.Format("RefID={0}", RefID)
+        Dim query As String = String.Format("RefID={0}", Uri.EscapeDataString(If(RefID, "")))
         Return Await GetModelListAsync(Of ResourceModel)("Resource/GetResourceModelListByRefID", query).ConfigureAwait(False)
     End Function
 
     Public Async Function GetResourceModelListByResourceDscAsync(ResourceDsc As String) As Task(Of ServerModelListReplyContext(Of ResourceModel))
-        Dim query As String = String.Format("ResourceDsc={0}", ResourceDsc)
+        Dim query As String = String.Format("ResourceDsc={0}", Uri.EscapeDataString(If(ResourceDsc, "")))
         Return Await GetModelListAsync(Of ResourceModel)("Resource/GetResourceModelListByResourceDsc", query).ConfigureAwait(False)
     End Function
 
@@ -303,7 +308,7 @@ Public Class ResourceProxy
     End Function
 
     Public Async Function SelectByRefIDAndTeacherIDAsync(TeacherID As Guid, ID As String) As Task(Of ServerModelListReplyContext(Of Resource_SelectByRefIDAndTeacherIDModel))
-        Dim query As String = String.Format("TeacherID={0}&ID={1}", TeacherID, ID)
+        Dim query As String = String.Format("TeacherID={0}&ID={1}", TeacherID, Uri.EscapeDataString(If(ID, "")))
         Return Await GetModelListAsync(Of Resource_SelectByRefIDAndTeacherIDModel)("Resource/SelectByRefIDAndTeacherID", query).ConfigureAwait(False)
     End Function
 
@@ -426,7 +431,7 @@ Public Class ResourceProxy
                                     cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncModel.LastSyncDateTime)
+                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", syncModel.LastSyncDateTime))
                                 End If
                                 Await cmdUpdate.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -477,7 +482,7 @@ Public Class ResourceProxy
                                     cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", syncModel.LastSyncDateTime))
                                 End If
                                 Await cmdInsert.ExecuteNonQueryAsync()
@@ -485,7 +490,7 @@ Public Class ResourceProxy
                                 rc.Success = False
                                 rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
                                 rc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
-                                Exit For
+                                Return rc
                             End Try
                         End If
                     Next
@@ -493,6 +498,7 @@ Public Class ResourceProxy
                     rc.Success = False
                     rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
                     rc.ErrorContext.AdditionalInformation = "Connection String : " & cn.Connection.ConnectionString
+                    Return rc
                 End Try
 
                 trans.Commit()
