@@ -74,7 +74,12 @@ Public Class ResourceRepairProxy
                 Dim SQLCommand As List(Of String) = ResourceRepairModel.GetCreateSQLite(Me.UseMasterDatabase)
 
                 For Each Command As String In SQLCommand
-                    LocalDatabase.ExecuteLocalSQL(Command, DatabaseConnection.Connection)
+                    Dim CreateTableResult = LocalDatabase.ExecuteLocalSQL(Command, DatabaseConnection.Connection)
+                    If CreateTableResult.Success = False Then
+                        bOK.Success = False
+                        bOK.ErrorContext = CreateTableResult.ErrorContext
+                        Return bOK
+                    End If
                 Next
                 ' False tells the caller that the table was just created and is empty. True means
                 ' the existing table and its rows were kept.
@@ -196,7 +201,7 @@ Public Class ResourceRepairProxy
                                     SQLCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", System.DateTime.Now))
                                 Else
                                     SQLCmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", System.DateTime.Now))
-                                    SQLCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", ResourceRepairMod.LastSyncDateTime)
+                                    SQLCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ResourceRepairMod.LastSyncDateTime))
                                 End If
                                 Await SQLCmdUpdate.ExecuteNonQueryAsync
 
@@ -223,7 +228,7 @@ Public Class ResourceRepairProxy
                                     SQLCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     SQLCmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", System.DateTime.Now))
                                 Else
-                                    SQLCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", System.DateTime.Now)
+                                    SQLCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", System.DateTime.Now))
                                     SQLCmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ResourceRepairMod.LastSyncDateTime))
                                 End If
                                 Await SQLCmdInsert.ExecuteNonQueryAsync
@@ -232,10 +237,10 @@ Public Class ResourceRepairProxy
                                 ctx.Success = False
                                 ctx.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 ctx.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLCmdInsert)
-                                ' Leaving the loop here still reaches the commit below. Records
-                                ' written before the failing insert are kept, and ctx carries the
+                                ' Returning here skips the commit below, so records written
+                                ' before the failing insert are rolled back, and ctx carries the
                                 ' error.
-                                Exit For
+                                Return ctx
                             End Try
                         End If
                     Next
@@ -243,9 +248,8 @@ Public Class ResourceRepairProxy
                     ctx.Success = False
                     ctx.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     ctx.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.Connection.ConnectionString
+                    Return ctx
                 End Try
-                ' The commit runs even when the outer catch has fired. Callers must check
-                ' ctx.Success rather than assume nothing was written.
                 SqlTransaction.Commit()
             End Using
         End Using
@@ -450,12 +454,12 @@ Public Class ResourceRepairProxy
 
 
     Public Async Function GetResourceRepairModelListByRepairerIDAsync(RepairerID As System.Guid) As Task(Of ServerModelListReplyContext(Of ResourceRepairModel))
-        Dim QSCommand As String = $"RepairerID={RepairerID}		"
+        Dim QSCommand As String = $"RepairerID={RepairerID}"
         Return Await Me.GetModelListAsync(Of ResourceRepairModel)("ResourceRepair/GetResourceRepairModelListByRepairerID", QSCommand).ConfigureAwait(False)
     End Function
 
     Public Async Function GetResourceRepairModelListByResourceIDAsync(ResourceID As System.Guid) As Task(Of ServerModelListReplyContext(Of ResourceRepairModel))
-        Dim QSCommand As String = $"ResourceID={ResourceID}		"
+        Dim QSCommand As String = $"ResourceID={ResourceID}"
         Return Await Me.GetModelListAsync(Of ResourceRepairModel)("ResourceRepair/GetResourceRepairModelListByResourceID", QSCommand).ConfigureAwait(False)
     End Function
 
