@@ -89,7 +89,12 @@ Public Class ResourceTypeProxy
                 '=============================================================================================
 
                 For Each s In sqlList
-                    LocalDatabase.ExecuteLocalSQL(s, dbConnection.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(s, dbConnection.Connection)
+                    If Not createReply.Success Then
+                        _return.Success = False
+                        _return.ErrorContext = createReply.ErrorContext
+                        Return _return
+                    End If
                 Next
 
                 '=============================================================================================
@@ -213,7 +218,7 @@ Public Class ResourceTypeProxy
                                                 updateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                             Else
                                                 updateCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                                updateCmd.Parameters.AddWithValue("@LastSyncDateTime", mdl.LastSyncDateTime)
+                                                updateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{mdl.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                             End If
                                             Await updateCmd.ExecuteNonQueryAsync()
                                         Catch ex As Exception
@@ -236,7 +241,7 @@ Public Class ResourceTypeProxy
                                                 insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 insertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                             Else
-                                                insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                                insertCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                                 insertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{mdl.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                             End If
                                             Await insertCmd.ExecuteNonQueryAsync()
@@ -244,7 +249,7 @@ Public Class ResourceTypeProxy
                                             _return.Success = False
                                             _return.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                             _return.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCmd)
-                                            Exit For
+                                            Return _return
                                         End Try
 
                                     End If
@@ -255,13 +260,13 @@ Public Class ResourceTypeProxy
                                 _return.Success = False
                                 _return.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 _return.ErrorContext.AdditionalInformation = "Connection String : " & dbConnection.Connection.ConnectionString
+                                Return _return
                             End Try
                         End Using
                     End Using
                 End Using
 
-                ' Reached once the loop finishes or is left early; all upserts become visible
-                ' together.
+                ' Reached once the loop finishes; all upserts become visible together.
                 dbTran.Commit()
             End Using
         End Using
@@ -473,7 +478,7 @@ Public Class ResourceTypeProxy
     End Function
 
     Public Async Function GetResourceTypeModelListByResourceGroupAsync(ResourceGroup As Guid) As Task(Of ServerModelListReplyContext(Of ResourceTypeModel))
-        Dim parameters = $"ResourceGroup={ResourceGroup}{vbTab}{vbTab}"
+        Dim parameters = $"ResourceGroup={ResourceGroup}"
 
         Return Await Me.GetModelListAsync(Of ResourceTypeModel)("ResourceType/GetResourceTypeModelListByResourceGroup", parameters).ConfigureAwait(False)
     End Function
