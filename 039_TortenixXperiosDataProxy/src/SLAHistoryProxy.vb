@@ -77,7 +77,7 @@ Public Class SLAHistoryProxy
        ByVal SLA As System.Guid) _
   As Task(Of ServerModelListReplyContext(Of SLAHistoryModel))
 
-    Dim Parameters As String = String.Format("SLA={0}		",
+    Dim Parameters As String = String.Format("SLA={0}",
        SLA)
 
     Dim mReply As ServerModelListReplyContext(Of SLAHistoryModel) =
@@ -203,7 +203,7 @@ Public Async Function GetSLAHistoryModelAsync(
        ByVal AcademicYearTerm As System.Guid) _
   As Task(Of ServerModelListReplyContext(Of SLAHistoryModel))
 
-    Dim Parameters As String = String.Format("AcademicYearTerm={0}		",
+    Dim Parameters As String = String.Format("AcademicYearTerm={0}",
        AcademicYearTerm)
 
     Dim mReply As ServerModelListReplyContext(Of SLAHistoryModel) =
@@ -219,7 +219,7 @@ Public Async Function GetSLAHistoryModelAsync(
        ByVal ActivityPlan As System.Guid) _
   As Task(Of ServerModelListReplyContext(Of SLAHistoryModel))
 
-    Dim Parameters As String = String.Format("ActivityPlan={0}		",
+    Dim Parameters As String = String.Format("ActivityPlan={0}",
        ActivityPlan)
 
     Dim mReply As ServerModelListReplyContext(Of SLAHistoryModel) =
@@ -235,7 +235,7 @@ Public Async Function GetSLAHistoryModelAsync(
        ByVal HireID As System.Guid) _
   As Task(Of ServerModelListReplyContext(Of SLAHistoryModel))
 
-    Dim Parameters As String = String.Format("HireID={0}		",
+    Dim Parameters As String = String.Format("HireID={0}",
        HireID)
 
     Dim mReply As ServerModelListReplyContext(Of SLAHistoryModel) =
@@ -251,7 +251,7 @@ Public Async Function GetSLAHistoryModelAsync(
        ByVal PurchaseID As System.Guid) _
   As Task(Of ServerModelListReplyContext(Of SLAHistoryModel))
 
-    Dim Parameters As String = String.Format("PurchaseID={0}		",
+    Dim Parameters As String = String.Format("PurchaseID={0}",
        PurchaseID)
 
     Dim mReply As ServerModelListReplyContext(Of SLAHistoryModel) =
