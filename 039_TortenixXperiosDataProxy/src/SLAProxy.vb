@@ -66,12 +66,15 @@ Public Class SLAProxy
 
                 Dim SQLs = SLAModel.GetCreateSQLite(UseMasterDatabase)
                 For Each SQL In SQLs
-                    LocalDatabase.ExecuteLocalSQL(SQL, conn.Connection)
+                    Dim createResult = LocalDatabase.ExecuteLocalSQL(SQL, conn.Connection)
+                    If Not createResult.Success Then
+                        rc.Success = False
+                        rc.ErrorContext = createResult.ErrorContext
+                        Return rc
+                    End If
                 Next
 
                 ' False tells the caller the table was just created rather than found current.
-                ' Success stays True here because the results of the create statements are not
-                ' checked.
                 rc.ReplyObject = False
             End If
         End Using
@@ -133,7 +136,7 @@ Public Class SLAProxy
 
     Public Async Function GetSLAModelListByAcademicYearAsync(ByVal AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of SLAModel))
 
-        Dim Predicate As String = $"AcademicYear={AcademicYear}		"
+        Dim Predicate As String = $"AcademicYear={AcademicYear}"
         Dim rc = Await GetModelListAsync(Of SLAModel)("SLA/GetSLAModelListByAcademicYear", Predicate).ConfigureAwait(False)
         Return rc
 
@@ -142,7 +145,7 @@ Public Class SLAProxy
 
     Public Async Function GetSLAModelListByContactIDAsync(ByVal ContactID As Guid) As Task(Of ServerModelListReplyContext(Of SLAModel))
 
-        Dim Predicate As String = $"ContactID={ContactID}		"
+        Dim Predicate As String = $"ContactID={ContactID}"
         Dim rc = Await GetModelListAsync(Of SLAModel)("SLA/GetSLAModelListByContactID", Predicate).ConfigureAwait(False)
         Return rc
 
@@ -151,7 +154,7 @@ Public Class SLAProxy
 
     Public Async Function GetSLAModelListBySignedByAsync(ByVal SignedBy As Guid) As Task(Of ServerModelListReplyContext(Of SLAModel))
 
-        Dim Predicate As String = $"SignedBy={SignedBy}		"
+        Dim Predicate As String = $"SignedBy={SignedBy}"
         Dim rc = Await GetModelListAsync(Of SLAModel)("SLA/GetSLAModelListBySignedBy", Predicate).ConfigureAwait(False)
         Return rc
 
@@ -279,7 +282,7 @@ Public Class SLAProxy
                                     cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
 
                                 Await cmdUpdate.ExecuteNonQueryAsync
@@ -306,7 +309,7 @@ Public Class SLAProxy
                                     cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
                                 Await cmdInsert.ExecuteNonQueryAsync
@@ -314,10 +317,8 @@ Public Class SLAProxy
                                 rc.Success = False
                                 rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 rc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
-                                ' An insert failure leaves the loop with Exit For instead of
-                                ' returning, so the commit below still keeps every row written
-                                ' earlier in the batch while rc reports the failure.
-                                Exit For
+                                ' Returning before the commit rolls back the rows written earlier in this batch.
+                                Return rc
                             End Try
                         End If
                     Next
@@ -325,10 +326,10 @@ Public Class SLAProxy
                     rc.Success = False
                     rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     rc.ErrorContext.AdditionalInformation = "Connection String : " & conn.Connection.ConnectionString
+                    Return rc
                 End Try
-                ' The commit is reached after a full pass, after an insert failure, and after the
-                ' outer catch, so rc.Success rather than the commit tells the caller whether the
-                ' batch completed.
+                ' The commit is reached only after a full pass; every failure returns before it,
+                ' so the uncommitted transaction rolls back.
                 ts.Commit()
             End Using
         End Using
@@ -571,7 +572,7 @@ Public Class SLAProxy
 
 
     Public Async Function SelectSLAHistoryBySchoolAsync(ByVal SchoolID As Guid, ByVal Status As String) As Task(Of ServerModelListReplyContext(Of SLA_SelectSLAHistoryBySchoolModel))
-        Dim Predicate As String = $"SchoolID={SchoolID}&Status={Status}"
+        Dim Predicate As String = $"SchoolID={SchoolID}&Status={Uri.EscapeDataString(If(Status, String.Empty))}"
         Dim rc = Await GetModelListAsync(Of SLA_SelectSLAHistoryBySchoolModel)("SLA/SelectSLAHistoryBySchool", Predicate).ConfigureAwait(False)
         Return rc
     End Function
