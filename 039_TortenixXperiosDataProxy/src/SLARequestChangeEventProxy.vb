@@ -55,7 +55,12 @@ Public Class SLARequestChangeEventProxy
                 End If
 
                 For Each q In SLARequestChangeEventModel.GetCreateSQLite(Me.UseMasterDatabase)
-                    LocalDatabase.ExecuteLocalSQL(q, dbconn.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(q, dbconn.Connection)
+                    If createReply.Success = False Then
+                        reply.Success = createReply.Success
+                        reply.ErrorContext = createReply.ErrorContext
+                        Return reply
+                    End If
                 Next
                 reply.ReplyObject = False
             End If
@@ -195,6 +200,7 @@ Public Class SLARequestChangeEventProxy
                     _sr.Success = False
                     _sr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     _sr.ErrorContext.AdditionalInformation = "Connection String : " & dbconn.Connection.ConnectionString
+                    Return _sr
                 End Try
 
                 dbTransaction.Commit()
