@@ -76,7 +76,12 @@ Public Class SLARequestChangeProxy
 
 				Dim loSQLs = SLARequestChangeModel.GetCreateSQLite(UseMasterDatabase)
 				For Each lcSQL In loSQLs
-					LocalDatabase.ExecuteLocalSQL(lcSQL, loConn.Connection)
+					Dim createReply = LocalDatabase.ExecuteLocalSQL(lcSQL, loConn.Connection)
+					If createReply.Success = False Then
+						loResponse.Success = False
+						loResponse.ErrorContext = createReply.ErrorContext
+						Return loResponse
+					End If
 				Next
 
 				' False tells the caller that the table was just created or rebuilt. True means it
@@ -267,7 +272,7 @@ Public Class SLARequestChangeProxy
 												loInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 											Else
 												loInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-												loInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", loModel.LastSyncDateTime)
+												loInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", loModel.LastSyncDateTime))
 											End If
 											Await loInsertCommand.ExecuteNonQueryAsync
 										Catch ex As Exception
@@ -297,7 +302,7 @@ Public Class SLARequestChangeProxy
 												loUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 												loUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 											Else
-												loUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+												loUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 												loUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", loModel.LastSyncDateTime))
 											End If
 											Await loUpdateCommand.ExecuteNonQueryAsync
@@ -305,10 +310,8 @@ Public Class SLARequestChangeProxy
 											loResponse.Success = False
 											loResponse.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 											loResponse.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(loUpdateCommand)
-											' Exit For still reaches the Commit below, so rows
-											' written before this one are kept even though the
-											' reply reports failure.
-											Exit For
+											' Returning before the commit rolls back the rows written earlier in this batch.
+											Return loResponse
 										End Try
 									End If
 
@@ -318,6 +321,7 @@ Public Class SLARequestChangeProxy
 								loResponse.Success = False
 								loResponse.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 								loResponse.ErrorContext.AdditionalInformation = "Connection String : " & loConn.Connection.ConnectionString
+								Return loResponse
 							End Try
 						End Using
 					End Using
@@ -533,22 +537,22 @@ Public Class SLARequestChangeProxy
 	End Function
 
 	Public Async Function GetSLARequestChangeModelListByActivityAsync(Activity As Guid) As Task(Of ServerModelListReplyContext(Of SLARequestChangeModel))
-		Dim lcPredicate As String = String.Format("Activity={0}" & vbTab & vbTab, Activity)
+		Dim lcPredicate As String = String.Format("Activity={0}", Activity)
 		Return Await Me.GetModelListAsync(Of SLARequestChangeModel)("SLARequestChange/GetSLARequestChangeModelListByActivity", lcPredicate).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetSLARequestChangeModelListByActivityPlanAsync(ActivityPlan As Guid) As Task(Of ServerModelListReplyContext(Of SLARequestChangeModel))
-		Dim lcPredicate As String = String.Format("ActivityPlan={0}" & vbTab & vbTab, ActivityPlan)
+		Dim lcPredicate As String = String.Format("ActivityPlan={0}", ActivityPlan)
 		Return Await Me.GetModelListAsync(Of SLARequestChangeModel)("SLARequestChange/GetSLARequestChangeModelListByActivityPlan", lcPredicate).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetSLARequestChangeModelListByContactIDAsync(ContactID As Guid) As Task(Of ServerModelListReplyContext(Of SLARequestChangeModel))
-		Dim lcPredicate As String = String.Format("ContactID={0}" & vbTab & vbTab, ContactID)
+		Dim lcPredicate As String = String.Format("ContactID={0}", ContactID)
 		Return Await Me.GetModelListAsync(Of SLARequestChangeModel)("SLARequestChange/GetSLARequestChangeModelListByContactID", lcPredicate).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetSLARequestChangeModelListBySchoolIDAsync(SchoolID As Guid) As Task(Of ServerModelListReplyContext(Of SLARequestChangeModel))
-		Dim lcPredicate As String = String.Format("SchoolID={0}" & vbTab & vbTab, SchoolID)
+		Dim lcPredicate As String = String.Format("SchoolID={0}", SchoolID)
 		Return Await Me.GetModelListAsync(Of SLARequestChangeModel)("SLARequestChange/GetSLARequestChangeModelListBySchoolID", lcPredicate).ConfigureAwait(False)
 	End Function
 
