@@ -70,7 +70,7 @@ Partial Public Class SMSPriceProxy
     Public Async Function UpdateSMSPriceToSyncAsync(RecordInSync As Boolean, SMSPriceModel As SMSPriceModel) As Task(Of ServerReplyContext)
         ' A single model goes through the list path, so the same transaction, upsert and timestamp
         ' rules apply.
-        Return Await Me.UpdateSMSPriceListToSyncAsync(RecordInSync, New List(Of SMSPriceModel) From {SMSPriceModel})
+        Return Await Me.UpdateSMSPriceListToSyncAsync(RecordInSync, New List(Of SMSPriceModel) From {SMSPriceModel}).ConfigureAwait(False)
     End Function
 
 
