@@ -56,7 +56,12 @@ Partial Public Class SMSPriceProxy
                 End If
                 Dim SQLList = SMSPriceModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each sql In SQLList
-                    LocalDatabase.ExecuteLocalSQL(sql, db.Connection)
+                    Dim CreateResult = LocalDatabase.ExecuteLocalSQL(sql, db.Connection)
+                    If CreateResult.Success = False Then
+                        ReplyContext.Success = CreateResult.Success
+                        ReplyContext.ErrorContext = CreateResult.ErrorContext
+                        Return ReplyContext
+                    End If
                 Next
                 ReplyContext.ReplyObject = False
             End If
@@ -176,7 +181,7 @@ Partial Public Class SMSPriceProxy
                                             sqlCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                         Else
                                             sqlCmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                            sqlCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncSMSPrice.LastSyncDateTime)
+                                            sqlCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", syncSMSPrice.LastSyncDateTime))
                                         End If
 
                                         Try
@@ -199,7 +204,7 @@ Partial Public Class SMSPriceProxy
                                             sqlCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                             sqlCmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                         Else
-                                            sqlCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                            sqlCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             sqlCmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", syncSMSPrice.LastSyncDateTime))
                                         End If
 
@@ -209,11 +214,9 @@ Partial Public Class SMSPriceProxy
                                             ReplyContext.Success = False
                                             ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             ReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlCmdInsert)
-                                            ' An insert failure leaves the loop instead of
-                                            ' returning, so the Commit below still keeps the rows
-                                            ' written before it. The same holds after the outer
-                                            ' catch.
-                                            Exit For
+                                            ' An insert failure returns before the Commit below, as the outer catch
+                                            ' does, so the rows written before it are rolled back.
+                                            Return ReplyContext
                                         End Try
                                     End If
 
@@ -225,6 +228,7 @@ Partial Public Class SMSPriceProxy
                     ReplyContext.Success = False
                     ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " + db.Connection.ConnectionString
+                    Return ReplyContext
                 End Try
 
                 sqlTran.Commit()
