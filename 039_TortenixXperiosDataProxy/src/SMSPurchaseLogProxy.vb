@@ -43,7 +43,7 @@ Public Class SMSPurchaseLogProxy
 
 
     Public Async Function GetSMSPurchaseLogModelListByUserIDAsync(ByVal UserID As Guid) As Task(Of ServerModelListReplyContext(Of SMSPurchaseLogModel))
-        Dim Args As String = String.Format("UserID={0}		", UserID)
+        Dim Args As String = String.Format("UserID={0}", UserID)
 
 
         Return Await GetModelListAsync(Of SMSPurchaseLogModel)("SMSPurchaseLog/GetSMSPurchaseLogModelListByUserID", Args).ConfigureAwait(False)
