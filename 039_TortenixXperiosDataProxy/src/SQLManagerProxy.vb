@@ -5,7 +5,7 @@ Partial Public Class SQLManagerProxy
 	Inherits TortenixBaseProxy
 
 	Public Async Function CheckDeleteAllowedAsync(TableName As String, KeyValue As Guid, DirectTables As String) As Task(Of ServerObjectReplyContext(Of String))
-		Return Await GetObjectAsync(Of String)("SQLManager/CheckDeleteAllowed", $"TableName={TableName}&KeyValue={KeyValue}&DirectTables={DirectTables}").ConfigureAwait(False)
+		Return Await GetObjectAsync(Of String)("SQLManager/CheckDeleteAllowed", $"TableName={Uri.EscapeDataString(If(TableName, String.Empty))}&KeyValue={KeyValue}&DirectTables={Uri.EscapeDataString(If(DirectTables, String.Empty))}").ConfigureAwait(False)
 	End Function
 
 	Public Async Function ExecuteSelectQueryAsync(SQLCommandModel As SQLCommandModel) As Task(Of ServerDataSetReplyContext)
@@ -21,7 +21,7 @@ Partial Public Class SQLManagerProxy
 		' the JSON select call.
 		Dim schemaInfoReply As Core.ServerObjectReplyContext(Of List(Of Tuple(Of String, String))) =
 			Await PostAndGetObjectAsync(Of SQLCommandModel, List(Of Tuple(Of String, String)))(
-				"SQLManager/ExecuteSelectSchemaInfo", "", SQLCommandModel)
+				"SQLManager/ExecuteSelectSchemaInfo", "", SQLCommandModel).ConfigureAwait(False)
 
 		' A failed schema read returns here, so ExecuteSelectAsJson is never posted. The schema
 		' error is copied into a DataTable reply and tagged "Reading Schema".
