@@ -73,6 +73,11 @@ Public Class SchoolCategoryProxy
                 Dim LocalTableSqlList = SchoolCategoryModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each itm As String In LocalTableSqlList
                     Dim Result = LocalDatabase.ExecuteLocalSQL(itm, cn.Connection)
+                    If Not Result.Success Then
+                        rtn.Success = False
+                        rtn.ErrorContext = Result.ErrorContext
+                        Return rtn
+                    End If
                 Next
 
                 ' False tells the caller that the table was just created and is empty. True means
@@ -176,7 +181,7 @@ Public Class SchoolCategoryProxy
                                     updateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     updateCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", itm.LastSyncDateTime)
+                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{itm.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
                                 Await updateCmd.ExecuteNonQueryAsync()
@@ -200,7 +205,7 @@ Public Class SchoolCategoryProxy
                                     insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{itm.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
@@ -209,7 +214,7 @@ Public Class SchoolCategoryProxy
                                 rtn.Success = False
                                 rtn.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
                                 rtn.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCmd)
-                                Exit For
+                                Return rtn
                             End Try
 
                         End If
@@ -218,6 +223,7 @@ Public Class SchoolCategoryProxy
                     rtn.Success = False
                     rtn.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
                     rtn.ErrorContext.AdditionalInformation = "Connection String : " & cn.Connection.ConnectionString
+                    Return rtn
                 End Try
 
                 tn.Commit()
