@@ -16,9 +16,9 @@ Partial Public Class SchoolProxy
     End Function
 
     Public Async Function SelectSLAAsync(SchoolID As Guid, AcademicYear As Guid, FinancialYear As Integer, ServiceType As Guid, Status As String) As Task(Of ServerModelListReplyContext(Of School_SelectSLAModel))
-        ' Status goes into the query exactly as given, so it must not contain '&', '=' or '#'.
+        ' Status is URL-encoded, so '&', '=' or '#' in it reach the server as text.
         ' The Guids need no escaping because they format as hex digits and hyphens.
-        Dim Args As String = String.Format("SchoolID={0}&AcademicYear={1}&FinancialYear={2}&ServiceType={3}&Status={4}", SchoolID, AcademicYear, FinancialYear, ServiceType, Status)
+        Dim Args As String = String.Format("SchoolID={0}&AcademicYear={1}&FinancialYear={2}&ServiceType={3}&Status={4}", SchoolID, AcademicYear, FinancialYear, ServiceType, Uri.EscapeDataString(If(Status, String.Empty)))
         Dim ResultContext As ServerModelListReplyContext(Of School_SelectSLAModel) = Await GetModelListAsync(Of School_SelectSLAModel)("School/SelectSLA", Args).ConfigureAwait(False)
 
         Return ResultContext
