@@ -14,7 +14,7 @@ Partial Public Class SchoolProxy
   Public Async Function GetSchoolModelListByAreaAsync(Area As Guid, SchoolDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of SchoolModel))
     ' The Guid is written in its default hyphenated form, and the mask as a decimal integer. For
     ' example, flags 1 and 4 combined with Or are sent as "SchoolDependantsMask=5".
-    Dim query = $"Area={Area}&SchoolDependantsMask={SchoolDependantsMask}" & vbTab & vbTab
+    Dim query = $"Area={Area}&SchoolDependantsMask={SchoolDependantsMask}"
     ' ConfigureAwait(False) means the continuation does not need to resume on the caller's
     ' synchronization context.
     Return Await GetModelListAsync(Of SchoolModel)("School/GetSchoolModelListByArea", query).ConfigureAwait(False)
@@ -31,7 +31,7 @@ Partial Public Class SchoolProxy
   Public Async Function GetSchoolModelListBySchoolIDAsync(SchoolID As Guid, SchoolDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of SchoolModel))
     ' Filtering by a single SchoolID still returns a list reply, so callers read the school from
     ' that list. An unknown ID can give an empty list rather than Nothing.
-    Dim query = $"SchoolID={SchoolID}&SchoolDependantsMask={SchoolDependantsMask}" & vbTab & vbTab
+    Dim query = $"SchoolID={SchoolID}&SchoolDependantsMask={SchoolDependantsMask}"
     Return Await GetModelListAsync(Of SchoolModel)("School/GetSchoolModelListBySchoolID", query).ConfigureAwait(False)
   End Function
 #End Region
@@ -46,7 +46,7 @@ Partial Public Class SchoolProxy
   Public Async Function GetSchoolModelListByFundingAsync(Funding As Guid, SchoolDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of SchoolModel))
     ' Funding, LocalAuthority, Prospectus and SchoolCategory build the query the same way as
     ' Area, with only the key name and route changed.
-    Dim query = $"Funding={Funding}&SchoolDependantsMask={SchoolDependantsMask}" & vbTab & vbTab
+    Dim query = $"Funding={Funding}&SchoolDependantsMask={SchoolDependantsMask}"
     ' The route name and the query key together select the server filter, so renaming one
     ' without the other changes which filter the server applies.
     Return Await GetModelListAsync(Of SchoolModel)("School/GetSchoolModelListByFunding", query).ConfigureAwait(False)
@@ -61,7 +61,7 @@ Partial Public Class SchoolProxy
   ''' <param name="SchoolDependantsMask">Mask of SchoolDependantsFlags showing dependant items to fetch</param>
   ''' <returns>A <see cref="ServerModelListReplyContext(Of SchoolModel)"/> containing a list of schoolModels for this LocalAuthority</returns>
   Public Async Function GetSchoolModelListByLocalAuthorityAsync(LocalAuthority As Guid, SchoolDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of SchoolModel))
-    Dim query = $"LocalAuthority={LocalAuthority}&SchoolDependantsMask={SchoolDependantsMask}" & vbTab & vbTab
+    Dim query = $"LocalAuthority={LocalAuthority}&SchoolDependantsMask={SchoolDependantsMask}"
     Return Await GetModelListAsync(Of SchoolModel)("School/GetSchoolModelListByLocalAuthority", query).ConfigureAwait(False)
   End Function
 #End Region
@@ -74,9 +74,9 @@ Partial Public Class SchoolProxy
   ''' <param name="LikeName">String containing (part of) the placename of interest. Can be null.</param>
   ''' <returns>A <see cref="ServerModelListReplyContext(Of School_FindSchoolsModel)"/> containing the schools found by the server</returns>
   Public Async Function FindSchoolsAsync(LikeTown As String, LikeName As String) As Task(Of ServerModelListReplyContext(Of School_FindSchoolsModel))
-    ' A Nothing argument is interpolated as an empty string, so a missing town is still sent as
-    ' "LikeTown=&LikeName=abbey". The values are inserted as given, without URL encoding.
-    Dim query = $"LikeTown={LikeTown}&LikeName={LikeName}"
+    ' A Nothing argument is sent as an empty string, so a missing town is still sent as
+    ' "LikeTown=&LikeName=abbey". The values are URL-encoded.
+    Dim query = $"LikeTown={Uri.EscapeDataString(If(LikeTown, String.Empty))}&LikeName={Uri.EscapeDataString(If(LikeName, String.Empty))}"
     ' The reply uses School_FindSchoolsModel rather than SchoolModel, and there is no dependants
     ' mask, so search results carry no dependant items.
     Return Await GetModelListAsync(Of School_FindSchoolsModel)("School/FindSchools", query).ConfigureAwait(False)
@@ -91,7 +91,7 @@ Partial Public Class SchoolProxy
   ''' <param name="SchoolDependantsMask">Mask of SchoolDependantsFlags showing dependant items to fetch</param>
   ''' <returns>A <see cref="ServerModelListReplyContext(Of SchoolModel)"/> containing a list of schoolModels for this Prospectus</returns>
   Public Async Function GetSchoolModelListByProspectusAsync(Prospectus As Guid, SchoolDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of SchoolModel))
-    Dim query = $"Prospectus={Prospectus}&SchoolDependantsMask={SchoolDependantsMask}" & vbTab & vbTab
+    Dim query = $"Prospectus={Prospectus}&SchoolDependantsMask={SchoolDependantsMask}"
     Return Await GetModelListAsync(Of SchoolModel)("School/GetSchoolModelListByProspectus", query).ConfigureAwait(False)
   End Function
 #End Region
@@ -104,7 +104,7 @@ Partial Public Class SchoolProxy
   ''' <param name="SchoolDependantsMask">Mask of SchoolDependantsFlags showing dependant items to fetch</param>
   ''' <returns>A <see cref="ServerModelListReplyContext(Of SchoolModel)"/> containing a list of schoolModels for this SchoolCategory</returns>
   Public Async Function GetSchoolModelListBySchoolCategoryAsync(SchoolCategory As Guid, SchoolDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of SchoolModel))
-    Dim query = $"SchoolCategory={SchoolCategory}&SchoolDependantsMask={SchoolDependantsMask}" & vbTab & vbTab
+    Dim query = $"SchoolCategory={SchoolCategory}&SchoolDependantsMask={SchoolDependantsMask}"
     Return Await GetModelListAsync(Of SchoolModel)("School/GetSchoolModelListBySchoolCategory", query).ConfigureAwait(False)
   End Function
 #End Region
