@@ -12,7 +12,7 @@ Partial Public Class SchoolProxy : Inherits TortenixBaseProxy
 		Dim result As ServerModelListReplyContext(Of SchoolModel)
 		' The Guid goes in its default form of 32 hex digits in hyphenated groups, 36
 		' characters in all.
-		Dim _PostData As String = String.Format("SchoolType={0}&SchoolDependantsMask={1}" & vbTab & vbTab, SchoolType, SchoolDependantsMask)
+		Dim _PostData As String = String.Format("SchoolType={0}&SchoolDependantsMask={1}", SchoolType, SchoolDependantsMask)
 
 		' ConfigureAwait(False) lets the rest of this method run off the caller's
 		' synchronization context. The caller's own code after its Await is unaffected.
@@ -25,7 +25,7 @@ Partial Public Class SchoolProxy : Inherits TortenixBaseProxy
 	''' </summary>
 	Public Async Function GetSchoolModelListByManagerAsync(ByVal Manager As Guid, ByVal SchoolDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of SchoolModel))
 		Dim result As ServerModelListReplyContext(Of SchoolModel)
-		Dim _PostData As String = String.Format("Manager={0}&SchoolDependantsMask={1}" & vbTab & vbTab, Manager, SchoolDependantsMask)
+		Dim _PostData As String = String.Format("Manager={0}&SchoolDependantsMask={1}", Manager, SchoolDependantsMask)
 
 		result = Await MyBase.GetModelListAsync(Of SchoolModel)("School/GetSchoolModelListByManager", _PostData).ConfigureAwait(False)
 		Return result
@@ -36,18 +36,18 @@ Partial Public Class SchoolProxy : Inherits TortenixBaseProxy
 	''' </summary>
 	Public Async Function GetSchoolModelListByWardAsync(ByVal Ward As Guid, ByVal SchoolDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of SchoolModel))
 		Dim result As ServerModelListReplyContext(Of SchoolModel)
-		Dim _PostData As String = String.Format("Ward={0}&SchoolDependantsMask={1}" & vbTab & vbTab, Ward, SchoolDependantsMask)
+		Dim _PostData As String = String.Format("Ward={0}&SchoolDependantsMask={1}", Ward, SchoolDependantsMask)
 
 		result = Await MyBase.GetModelListAsync(Of SchoolModel)("School/GetSchoolModelListByWard", _PostData).ConfigureAwait(False)
 		Return result
 	End Function
 
 	''' <summary>
-	''' The DFE number is a string and is placed into the body exactly as given.
+	''' The DFE number is a string and is URL-encoded into the body.
 	''' </summary>
 	Public Async Function GetSchoolModelListByDFENumberAsync(ByVal DFENumber As String, ByVal SchoolDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of SchoolModel))
 		Dim result As ServerModelListReplyContext(Of SchoolModel)
-		Dim _PostData As String = String.Format("DFENumber={0}&SchoolDependantsMask={1}", DFENumber, SchoolDependantsMask)
+		Dim _PostData As String = String.Format("DFENumber={0}&SchoolDependantsMask={1}", Uri.EscapeDataString(If(DFENumber, String.Empty)), SchoolDependantsMask)
 
 		result = Await MyBase.GetModelListAsync(Of SchoolModel)("School/GetSchoolModelListByDFENumber", _PostData).ConfigureAwait(False)
 		Return result
@@ -58,7 +58,7 @@ Partial Public Class SchoolProxy : Inherits TortenixBaseProxy
 	''' </summary>
 	Public Async Function GetSchoolModelListByContactNameContactIDAsync(ByVal ContactName As String, ByVal ContactID As Guid, ByVal SchoolDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of SchoolModel))
 		Dim result As ServerModelListReplyContext(Of SchoolModel)
-		Dim _PostData As String = String.Format("ContactName={0}&ContactID={1}&SchoolDependantsMask={2}", ContactName, ContactID, SchoolDependantsMask)
+		Dim _PostData As String = String.Format("ContactName={0}&ContactID={1}&SchoolDependantsMask={2}", Uri.EscapeDataString(If(ContactName, String.Empty)), ContactID, SchoolDependantsMask)
 
 		result = Await MyBase.GetModelListAsync(Of SchoolModel)("School/GetSchoolModelListByContactNameContactID", _PostData).ConfigureAwait(False)
 		Return result
@@ -66,18 +66,18 @@ Partial Public Class SchoolProxy : Inherits TortenixBaseProxy
 
 	Public Async Function GetSchoolModelListByLastNameContactIDAsync(ByVal LastName As String, ByVal ContactID As Guid, ByVal SchoolDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of SchoolModel))
 		Dim result As ServerModelListReplyContext(Of SchoolModel)
-		Dim _PostData As String = String.Format("LastName={0}&ContactID={1}&SchoolDependantsMask={2}", LastName, ContactID, SchoolDependantsMask)
+		Dim _PostData As String = String.Format("LastName={0}&ContactID={1}&SchoolDependantsMask={2}", Uri.EscapeDataString(If(LastName, String.Empty)), ContactID, SchoolDependantsMask)
 
 		result = Await MyBase.GetModelListAsync(Of SchoolModel)("School/GetSchoolModelListByLastNameContactID", _PostData).ConfigureAwait(False)
 		Return result
 	End Function
 
 	''' <summary>
-	''' The postcode is placed into the body exactly as given.
+	''' The postcode is URL-encoded into the body.
 	''' </summary>
 	Public Async Function GetSchoolModelListByPostCodeAsync(ByVal PostCode As String, ByVal SchoolDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of SchoolModel))
 		Dim result As ServerModelListReplyContext(Of SchoolModel)
-		Dim _PostData As String = String.Format("PostCode={0}&SchoolDependantsMask={1}", PostCode, SchoolDependantsMask)
+		Dim _PostData As String = String.Format("PostCode={0}&SchoolDependantsMask={1}", Uri.EscapeDataString(If(PostCode, String.Empty)), SchoolDependantsMask)
 
 		result = Await MyBase.GetModelListAsync(Of SchoolModel)("School/GetSchoolModelListByPostCode", _PostData).ConfigureAwait(False)
 		Return result
