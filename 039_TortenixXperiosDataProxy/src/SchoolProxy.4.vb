@@ -23,9 +23,9 @@ Partial Public Class SchoolProxy
     ''' <param name="WebLink">Web Link to process</param>
     Public Async Function GenerateCreditsFromMissingLessonsAsync(HTML As String, WebLink As String) As Task(Of ServerModelListReplyContext(Of School_GenerateCreditsFromMissingLessonsModel))
 
-        ' Both values are placed into the parameter string exactly as given, in the same key=value
-        ' form as the other requests.
-        Dim params As String = $"HTML={HTML}&WebLink={WebLink}"
+        ' Both values are URL-encoded into the parameter string, in the same key=value form as the
+        ' other requests.
+        Dim params As String = $"HTML={Uri.EscapeDataString(If(HTML, String.Empty))}&WebLink={Uri.EscapeDataString(If(WebLink, String.Empty))}"
         Return Await GetModelListAsync(Of School_GenerateCreditsFromMissingLessonsModel)("School/GenerateCreditsFromMissingLessons", params).ConfigureAwait(False)
     End Function
 
@@ -34,7 +34,7 @@ Partial Public Class SchoolProxy
     ''' </summary>
     Public Async Function GetSchoolModelListByTownAsync(Town As String, SchoolDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of SchoolModel))
 
-        Dim params As String = $"Town={Town}&SchoolDependantsMask={SchoolDependantsMask}"
+        Dim params As String = $"Town={Uri.EscapeDataString(If(Town, String.Empty))}&SchoolDependantsMask={SchoolDependantsMask}"
         Return Await GetModelListAsync(Of SchoolModel)("School/GetSchoolModelListByTown", params).ConfigureAwait(False)
     End Function
 
@@ -43,7 +43,7 @@ Partial Public Class SchoolProxy
     ''' </summary>
     Public Async Function GetSchoolModelListByEmailAsync(Email As String, SchoolDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of SchoolModel))
 
-        Dim params As String = $"Email={Email}&SchoolDependantsMask={SchoolDependantsMask}"
+        Dim params As String = $"Email={Uri.EscapeDataString(If(Email, String.Empty))}&SchoolDependantsMask={SchoolDependantsMask}"
         Return Await GetModelListAsync(Of SchoolModel)("School/GetSchoolModelListByEmail", params).ConfigureAwait(False)
     End Function
 
@@ -52,7 +52,7 @@ Partial Public Class SchoolProxy
     ''' </summary>
     Public Async Function GetSchoolModelListByWorkEmailAsync(WorkEmail As String, SchoolDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of SchoolModel))
 
-        Dim params As String = $"WorkEmail={WorkEmail}&SchoolDependantsMask={SchoolDependantsMask}"
+        Dim params As String = $"WorkEmail={Uri.EscapeDataString(If(WorkEmail, String.Empty))}&SchoolDependantsMask={SchoolDependantsMask}"
         Return Await GetModelListAsync(Of SchoolModel)("School/GetSchoolModelListByWorkEmail", params).ConfigureAwait(False)
     End Function
 
@@ -63,7 +63,7 @@ Partial Public Class SchoolProxy
 
         ' The Boolean is written as "True" or "False" by interpolation, so a call with Individual
         ' set to True sends "Individual=True&ContactName=...".
-        Dim params As String = $"Individual={Individual}&ContactName={ContactName}&FirstName={FirstName}&LastName={LastName}&Email={Email}&FinanceEmail={FinanceEmail}&SchoolDependantsMask={SchoolDependantsMask}"
+        Dim params As String = $"Individual={Individual}&ContactName={Uri.EscapeDataString(If(ContactName, String.Empty))}&FirstName={Uri.EscapeDataString(If(FirstName, String.Empty))}&LastName={Uri.EscapeDataString(If(LastName, String.Empty))}&Email={Uri.EscapeDataString(If(Email, String.Empty))}&FinanceEmail={Uri.EscapeDataString(If(FinanceEmail, String.Empty))}&SchoolDependantsMask={SchoolDependantsMask}"
         Return Await GetModelListAsync(Of SchoolModel)("School/GetSchoolModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmail", params).ConfigureAwait(False)
     End Function
 
