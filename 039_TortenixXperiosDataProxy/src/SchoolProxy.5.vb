@@ -42,7 +42,7 @@ Partial Public Class SchoolProxy
     ''' </summary>
     Public Async Function UpdateSchoolToSyncAsync(RecordInSync As Boolean, SchoolModel As SchoolModel) As Task(Of ServerReplyContext)
         ' Wraps the single record in a one-element list.
-        Return Await UpdateSchoolListToSyncAsync(RecordInSync, New List(Of SchoolModel) From {SchoolModel})
+        Return Await UpdateSchoolListToSyncAsync(RecordInSync, New List(Of SchoolModel) From {SchoolModel}).ConfigureAwait(False)
     End Function
 
 #End Region
