@@ -118,7 +118,7 @@ Partial Public Class SchoolProxy
                                     updateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     updateCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", _SchoolModel.LastSyncDateTime)
+                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{_SchoolModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
                                 ' This statement does not set RecordDeleted, so an existing row
@@ -159,7 +159,7 @@ Partial Public Class SchoolProxy
                                     insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{_SchoolModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
@@ -168,19 +168,19 @@ Partial Public Class SchoolProxy
                                 _ServerReplyContext.Success = False
                                 _ServerReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                 _ServerReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCmd)
-                                ' Unlike the lookup and update failures, this leaves the loop and
-                                ' still reaches Commit. Rows written before the failing insert are
-                                ' kept, and the reply reports the failure.
-                                Exit For
+                                ' Like the lookup and update failures, this returns before Commit, so
+                                ' rows written before the failing insert are rolled back.
+                                Return _ServerReplyContext
                             End Try
                         End If
                     Next
                 Catch ex As Exception
                     ' A failure outside the per-row handlers is recorded with the connection
-                    ' string, then execution falls through to Commit.
+                    ' string, then returned before Commit.
                     _ServerReplyContext.Success = False
                     _ServerReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                     _ServerReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & _DatachaseConnection.Connection.ConnectionString
+                    Return _ServerReplyContext
                 End Try
 
                 tran.Commit()
