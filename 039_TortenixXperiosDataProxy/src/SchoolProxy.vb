@@ -69,7 +69,12 @@ Partial Public Class SchoolProxy
 
                 Dim cSQL = SchoolModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each SQLItem In cSQL
-                    LocalDatabase.ExecuteLocalSQL(SQLItem, xDBConnection.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(SQLItem, xDBConnection.Connection)
+                    If createReply.Success = False Then
+                        xReply.Success = False
+                        xReply.ErrorContext = createReply.ErrorContext
+                        Return xReply
+                    End If
                 Next
 
                 xReply.ReplyObject = False
