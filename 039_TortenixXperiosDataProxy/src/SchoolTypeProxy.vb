@@ -73,6 +73,11 @@ Public Class SchoolTypeProxy
                 Dim LocalTableSqlList = SchoolTypeModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each itm As String In LocalTableSqlList
                     Dim Result = LocalDatabase.ExecuteLocalSQL(itm, cn.Connection)
+                    If Not Result.Success Then
+                        rtn.Success = False
+                        rtn.ErrorContext = Result.ErrorContext
+                        Return rtn
+                    End If
                 Next
 
                 ' False tells the caller that the table was just created and is empty. True means
@@ -180,7 +185,7 @@ Public Class SchoolTypeProxy
                                     updateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     updateCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", itm.LastSyncDateTime)
+                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{itm.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
                                 Await updateCmd.ExecuteNonQueryAsync()
@@ -206,7 +211,7 @@ Public Class SchoolTypeProxy
                                     insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{itm.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
@@ -215,7 +220,7 @@ Public Class SchoolTypeProxy
                                 rtn.Success = False
                                 rtn.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
                                 rtn.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCmd)
-                                Exit For
+                                Return rtn
                             End Try
 
                         End If
@@ -224,6 +229,7 @@ Public Class SchoolTypeProxy
                     rtn.Success = False
                     rtn.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
                     rtn.ErrorContext.AdditionalInformation = "Connection String : " & cn.Connection.ConnectionString
+                    Return rtn
                 End Try
 
                 tn.Commit()
