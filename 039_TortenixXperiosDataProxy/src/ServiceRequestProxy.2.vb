@@ -10,7 +10,7 @@ Partial Public Class ServiceRequestProxy
     ''' </summary>
     Public Async Function GetServiceRequestModelListByProspectusItemAsync(ByVal ProspectusItem As Guid) As Task(Of ServerModelListReplyContext(Of Models.ServiceRequestModel))
 
-        Dim urlParameters As String = $"ProspectusItem={ProspectusItem}" & vbTab & vbTab
+        Dim urlParameters As String = $"ProspectusItem={ProspectusItem}"
 
         Return Await Me.GetModelListAsync(Of Models.ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByProspectusItem", urlParameters).ConfigureAwait(False)
 
@@ -18,7 +18,7 @@ Partial Public Class ServiceRequestProxy
 
     Public Async Function GetServiceRequestModelListByResourceIDAsync(ByVal ResourceID As Guid) As Task(Of ServerModelListReplyContext(Of Models.ServiceRequestModel))
 
-        Dim urlParameters As String = $"ResourceID={ResourceID}" & vbTab & vbTab
+        Dim urlParameters As String = $"ResourceID={ResourceID}"
 
         Return Await Me.GetModelListAsync(Of Models.ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByResourceID", urlParameters).ConfigureAwait(False)
 
@@ -26,7 +26,7 @@ Partial Public Class ServiceRequestProxy
 
     Public Async Function GetServiceRequestModelListByResourceGroupAsync(ByVal ResourceGroup As Guid) As Task(Of ServerModelListReplyContext(Of Models.ServiceRequestModel))
 
-        Dim urlParameters As String = $"ResourceGroup={ResourceGroup}" & vbTab & vbTab
+        Dim urlParameters As String = $"ResourceGroup={ResourceGroup}"
 
         Return Await Me.GetModelListAsync(Of Models.ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByResourceGroup", urlParameters).ConfigureAwait(False)
 
@@ -34,7 +34,7 @@ Partial Public Class ServiceRequestProxy
 
     Public Async Function GetServiceRequestModelListByServiceRequestAsync(ByVal ServiceRequest As Guid) As Task(Of ServerModelListReplyContext(Of Models.ServiceRequestModel))
 
-        Dim urlParameters As String = $"ServiceRequest={ServiceRequest}" & vbTab & vbTab
+        Dim urlParameters As String = $"ServiceRequest={ServiceRequest}"
 
         Return Await Me.GetModelListAsync(Of Models.ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByServiceRequest", urlParameters).ConfigureAwait(False)
 
@@ -42,7 +42,7 @@ Partial Public Class ServiceRequestProxy
 
     Public Async Function GetServiceRequestModelListByServiceTypeAsync(ByVal ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of Models.ServiceRequestModel))
 
-        Dim urlParameters As String = $"ServiceType={ServiceType}" & vbTab & vbTab
+        Dim urlParameters As String = $"ServiceType={ServiceType}"
 
         Return Await Me.GetModelListAsync(Of Models.ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByServiceType", urlParameters).ConfigureAwait(False)
 
