@@ -30,7 +30,7 @@ Partial Public Class ServiceRequestProxy
 
     Public Async Function UpdateServiceRequestToSyncAsync(RecordInSync As Boolean, ServiceRequestModel As Models.ServiceRequestModel) As Task(Of ServerReplyContext)
         ' Wraps the single model in a one-item list.
-        Return Await UpdateServiceRequestListToSyncAsync(RecordInSync, New List(Of Models.ServiceRequestModel) From {ServiceRequestModel})
+        Return Await UpdateServiceRequestListToSyncAsync(RecordInSync, New List(Of Models.ServiceRequestModel) From {ServiceRequestModel}).ConfigureAwait(False)
     End Function
 
 End Class
