@@ -184,7 +184,7 @@ Partial Public Class ServiceRequestProxy
                                     TestRecordUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     TestRecordUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    TestRecordUpdate.Parameters.AddWithValue("@LastSyncDateTime", oServiceRequest.LastSyncDateTime)
+                                    TestRecordUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{oServiceRequest.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
                                 Await TestRecordUpdate.ExecuteNonQueryAsync()
@@ -232,7 +232,7 @@ Partial Public Class ServiceRequestProxy
                                     TestRecordInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     TestRecordInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    TestRecordInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    TestRecordInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     TestRecordInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{oServiceRequest.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
@@ -241,11 +241,9 @@ Partial Public Class ServiceRequestProxy
                                 ReplyContext.Success = False
                                 ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString())
                                 ReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(TestRecordInsert)
-                                ' Unlike the two failures above, this leaves the loop but not the
-                                ' method. Execution continues to Commit, so rows written before
-                                ' this insert are kept. The remaining models are not written, and
-                                ' the reply still reports failure.
-                                Exit For
+                                ' Like the two failures above, this returns before Commit, so rows
+                                ' written before this insert are rolled back.
+                                Return ReplyContext
                             End Try
                         End If
 
@@ -253,15 +251,14 @@ Partial Public Class ServiceRequestProxy
 
                 Catch ex As Exception
                     ' Anything thrown outside the three inner handlers lands here. The connection
-                    ' string is reported instead of a command, and execution also continues to
-                    ' Commit.
+                    ' string is reported instead of a command, and the method returns before Commit.
                     ReplyContext.Success = False
                     ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString())
                     ReplyContext.ErrorContext.AdditionalInformation = $"Connection String : {myProxyDatabaseConnection.Connection.ConnectionString}"
+                    Return ReplyContext
                 End Try
 
-                ' Only reached when the loop completes, after an insert failure or after the outer
-                ' catch. The early returns never get here.
+                ' Only reached when the loop completes. The failure paths return before it.
                 CoreTransaction.Commit()
 
             End Using
