@@ -75,7 +75,12 @@ Partial Public Class ServiceRequestProxy
                 ' above.
                 Dim cmds = ServiceRequestModel.GetCreateSQLite(UseMasterDatabase)
                 For Each lstcmd In cmds
-                    LocalDatabase.ExecuteLocalSQL(lstcmd, cnt.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(lstcmd, cnt.Connection)
+                    If Not createReply.Success Then
+                        ro.Success = False
+                        ro.ErrorContext = createReply.ErrorContext
+                        Return ro
+                    End If
                 Next
                 ro.ReplyObject = False 'Created
             End If
@@ -130,38 +135,34 @@ Partial Public Class ServiceRequestProxy
     End Function
 
     Public Async Function SelectApprovalRequiredByTeacherAsync(TeacherID As Guid) As Task(Of ServerModelListReplyContext(Of ServiceRequest_SelectApprovalRequiredByTeacherModel))
-        ' Unlike the list queries below, this argument string has no trailing tabs. Keep each
-        ' argument string exactly as built.
         Dim argsString = $"TeacherID={TeacherID}"
         Dim ro = Await Me.GetModelListAsync(Of ServiceRequest_SelectApprovalRequiredByTeacherModel)("ServiceRequest/SelectApprovalRequiredByTeacher", argsString).ConfigureAwait(False)
         Return ro
     End Function
 
     Public Async Function GetServiceRequestModelListByAcademicYearAsync(AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of ServiceRequestModel))
-        ' The two trailing tab characters are part of the argument string sent to the service.
-        ' Keep them when changing the arguments.
-        Dim argsString = $"AcademicYear={AcademicYear}{vbTab}{vbTab}"
+        Dim argsString = $"AcademicYear={AcademicYear}"
 
         Dim ro = Await Me.GetModelListAsync(Of ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByAcademicYear", argsString).ConfigureAwait(False)
         Return ro
     End Function
 
     Public Async Function GetServiceRequestModelListByActivityRateAsync(ActivityRate As Guid) As Task(Of ServerModelListReplyContext(Of ServiceRequestModel))
-        Dim argsString = $"ActivityRate={ActivityRate}{vbTab}{vbTab}"
+        Dim argsString = $"ActivityRate={ActivityRate}"
 
         Dim ro = Await Me.GetModelListAsync(Of ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByActivityRate", argsString).ConfigureAwait(False)
         Return ro
     End Function
 
     Public Async Function GetServiceRequestModelListByBookerAsync(Booker As Guid) As Task(Of ServerModelListReplyContext(Of ServiceRequestModel))
-        Dim argsString = $"Booker={Booker}{vbTab}{vbTab}"
+        Dim argsString = $"Booker={Booker}"
 
         Dim ro = Await Me.GetModelListAsync(Of ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByBooker", argsString).ConfigureAwait(False)
         Return ro
     End Function
 
     Public Async Function GetServiceRequestModelListByDebtorAsync(Debtor As Guid) As Task(Of ServerModelListReplyContext(Of ServiceRequestModel))
-        Dim argsString = $"Debtor={Debtor}{vbTab}{vbTab}"
+        Dim argsString = $"Debtor={Debtor}"
 
         Dim ro = Await Me.GetModelListAsync(Of ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByDebtor", argsString).ConfigureAwait(False)
         Return ro
