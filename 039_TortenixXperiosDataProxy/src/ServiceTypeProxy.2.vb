@@ -11,9 +11,7 @@ Partial Public Class ServiceTypeProxy
     ''' </summary>
     Public Async Function GetServiceTypeModelListByNoteOfInterestAreaAsync(NoteOfInterestArea As Guid, ServiceTypeDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of ServiceTypeModel))
 
-        ' The format string ends with two tab characters after the mask, so they are sent as part
-        ' of the query text.
-        Dim QueryString As String = String.Format("NoteOfInterestArea={0}&ServiceTypeDependantsMask={1}		", NoteOfInterestArea, ServiceTypeDependantsMask)
+        Dim QueryString As String = String.Format("NoteOfInterestArea={0}&ServiceTypeDependantsMask={1}", NoteOfInterestArea, ServiceTypeDependantsMask)
         Dim SR As ServerModelListReplyContext(Of ServiceTypeModel) = Await GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByNoteOfInterestArea", QueryString).ConfigureAwait(False)
         Return SR
 
@@ -21,7 +19,7 @@ Partial Public Class ServiceTypeProxy
 
     Public Async Function GetServiceTypeModelListByTeacherActivityTypeAsync(TeacherActivityType As Guid, ServiceTypeDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of ServiceTypeModel))
 
-        Dim QueryString As String = String.Format("TeacherActivityType={0}&ServiceTypeDependantsMask={1}		", TeacherActivityType, ServiceTypeDependantsMask)
+        Dim QueryString As String = String.Format("TeacherActivityType={0}&ServiceTypeDependantsMask={1}", TeacherActivityType, ServiceTypeDependantsMask)
         Dim SR As ServerModelListReplyContext(Of ServiceTypeModel) = Await GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByTeacherActivityType", QueryString).ConfigureAwait(False)
         Return SR
 
@@ -29,7 +27,7 @@ Partial Public Class ServiceTypeProxy
 
     Public Async Function GetServiceTypeModelListByManagerAsync(Manager As Guid, ServiceTypeDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of ServiceTypeModel))
 
-        Dim QueryString As String = String.Format("Manager={0}&ServiceTypeDependantsMask={1}		", Manager, ServiceTypeDependantsMask)
+        Dim QueryString As String = String.Format("Manager={0}&ServiceTypeDependantsMask={1}", Manager, ServiceTypeDependantsMask)
         Dim SR As ServerModelListReplyContext(Of ServiceTypeModel) = Await GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByManager", QueryString).ConfigureAwait(False)
         Return SR
 
@@ -37,7 +35,7 @@ Partial Public Class ServiceTypeProxy
 
     Public Async Function GetServiceTypeModelListByAssistantManagerAsync(AssistantManager As Guid, ServiceTypeDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of ServiceTypeModel))
 
-        Dim QueryString As String = String.Format("AssistantManager={0}&ServiceTypeDependantsMask={1}		", AssistantManager, ServiceTypeDependantsMask)
+        Dim QueryString As String = String.Format("AssistantManager={0}&ServiceTypeDependantsMask={1}", AssistantManager, ServiceTypeDependantsMask)
         Dim SR As ServerModelListReplyContext(Of ServiceTypeModel) = Await GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByAssistantManager", QueryString).ConfigureAwait(False)
         Return SR
 
@@ -45,8 +43,7 @@ Partial Public Class ServiceTypeProxy
 
     Public Async Function GetServiceTypeModelListByServiceTypeCategoryAsync(ServiceTypeCategory As Byte, ServiceTypeDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of ServiceTypeModel))
 
-        ' The category byte is sent as a decimal from 0 to 255. Unlike the Guid filters, this
-        ' format string has no trailing tabs.
+        ' The category byte is sent as a decimal from 0 to 255.
         Dim QueryString As String = String.Format("ServiceTypeCategory={0}&ServiceTypeDependantsMask={1}", ServiceTypeCategory, ServiceTypeDependantsMask)
         Dim SR As ServerModelListReplyContext(Of ServiceTypeModel) = Await GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByServiceTypeCategory", QueryString).ConfigureAwait(False)
         Return SR
