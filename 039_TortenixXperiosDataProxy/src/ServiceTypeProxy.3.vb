@@ -46,7 +46,7 @@ Partial Public Class ServiceTypeProxy
     ''' </summary>
     Public Async Function UpdateServiceTypeToSyncAsync(ByVal RecordInSync As Boolean, ByVal ServiceTypeModel As ServiceTypeModel) As Task(Of ServerReplyContext)
         ' A single record goes through the list method as a one-element batch.
-        Return Await UpdateServiceTypeListToSyncAsync(RecordInSync, New List(Of ServiceTypeModel)({ServiceTypeModel}))
+        Return Await UpdateServiceTypeListToSyncAsync(RecordInSync, New List(Of ServiceTypeModel)({ServiceTypeModel})).ConfigureAwait(False)
     End Function
 #End Region
 
