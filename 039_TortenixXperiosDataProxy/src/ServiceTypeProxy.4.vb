@@ -215,7 +215,7 @@ Partial Public Class ServiceTypeProxy
                                     ' local edit, so ModifiedDateTime is set to now and the last
                                     ' sync time is carried over from the model.
                                     SQLUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", System.DateTime.Now))
-                                    SQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", DirectCast(ServiceTypeModel, BaseModel).LastSyncDateTime)
+                                    SQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DirectCast(ServiceTypeModel, BaseModel).LastSyncDateTime))
                                 End If
                                 ' The update touches only rows whose ServiceType equals the bound
                                 ' key, so it can affect only the row the check found.
@@ -331,7 +331,7 @@ Partial Public Class ServiceTypeProxy
                                     SQLInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     SQLInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", System.DateTime.Now))
                                 Else
-                                    SQLInsert.Parameters.AddWithValue("@ModifiedDateTime", System.DateTime.Now)
+                                    SQLInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", System.DateTime.Now))
                                     SQLInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DirectCast(ServiceTypeModel, BaseModel).LastSyncDateTime))
                                 End If
                                 Await SQLInsert.ExecuteNonQueryAsync
@@ -342,7 +342,7 @@ Partial Public Class ServiceTypeProxy
                                 ServerReply.Success = False
                                 ServerReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 ServerReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLInsert)
-                                Exit For
+                                Return ServerReply
                             End Try
                         End If
 
@@ -355,6 +355,7 @@ Partial Public Class ServiceTypeProxy
                     ServerReply.Success = False
                     ServerReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     ServerReply.ErrorContext.AdditionalInformation = "Connection String : " & DBConnection.Connection.ConnectionString
+                    Return ServerReply
                 End Try
                 ' The batch's writes become durable only at this point. Paths that return early
                 ' never reach this line.
