@@ -71,14 +71,12 @@ Partial Public Class ServiceTypeProxy
     End Function
 
     Public Async Function GetServiceTypeModelListByResourceServiceTypeAsync(ResourceServiceType As Guid, ServiceTypeDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ServiceTypeModel))
-        ' The tabs after the mask value are part of the query string that is sent.
-        Dim Params As String = String.Format("ResourceServiceType={0}&ServiceTypeDependantsMask={1}		", ResourceServiceType, ServiceTypeDependantsMask)
+        Dim Params As String = String.Format("ResourceServiceType={0}&ServiceTypeDependantsMask={1}", ResourceServiceType, ServiceTypeDependantsMask)
         Return Await Me.GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByResourceServiceType", Params).ConfigureAwait(False)
     End Function
 
     Public Async Function GetServiceTypeModelListByAreaAsync(Area As Guid, ServiceTypeDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ServiceTypeModel))
-        ' As with the resource service type query, the tabs after the mask are sent too.
-        Dim Params As String = String.Format("Area={0}&ServiceTypeDependantsMask={1}		", Area, ServiceTypeDependantsMask)
+        Dim Params As String = String.Format("Area={0}&ServiceTypeDependantsMask={1}", Area, ServiceTypeDependantsMask)
         Return Await Me.GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByArea", Params).ConfigureAwait(False)
     End Function
 
