@@ -78,7 +78,12 @@ Partial Public Class ServiceTypeProxy
                 ' connection.
                 For Each s In tbl
                     'Create table
-                    LocalDatabase.ExecuteLocalSQL(s, DBC.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(s, DBC.Connection)
+                    If Not CreateReply.Success Then
+                        o.Success = False
+                        o.ErrorContext = CreateReply.ErrorContext
+                        Return o
+                    End If
                 Next
                 ' False reports that the local table was invalid and has been recreated. True
                 ' means it already matched VersionNo and was left as it was.
@@ -216,7 +221,7 @@ Partial Public Class ServiceTypeProxy
 
         ' The mask is sent as a decimal integer, for example ServiceTypeDependantsMask=5 for bits
         ' 1 and 4.
-        Dim _Params = String.Format("Department={0}&ServiceTypeDependantsMask={1}		", Department, ServiceTypeDependantsMask)
+        Dim _Params = String.Format("Department={0}&ServiceTypeDependantsMask={1}", Department, ServiceTypeDependantsMask)
         Return Await Me.GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByDepartment", _Params) _
         .ConfigureAwait(False)
     End Function
@@ -225,7 +230,7 @@ Partial Public Class ServiceTypeProxy
         As Task(Of ServerModelListReplyContext(Of ServiceTypeModel))
 
         ' Same request shape as the department query, but the list is filtered by ledger code.
-        Dim _Params = String.Format("LedgerCode={0}&ServiceTypeDependantsMask={1}		", LedgerCode, ServiceTypeDependantsMask)
+        Dim _Params = String.Format("LedgerCode={0}&ServiceTypeDependantsMask={1}", LedgerCode, ServiceTypeDependantsMask)
         Return Await Me.GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByLedgerCode", _Params) _
         .ConfigureAwait(False)
     End Function
