@@ -84,7 +84,15 @@ Public Class SessionEventProxy
 
 				For Each s As String In sql
 
-					LocalDatabase.ExecuteLocalSQL(s, localDatabaseConnection.Connection)
+					Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(s, localDatabaseConnection.Connection)
+					If Not createReply.Success Then
+
+						ror.Success = False
+						ror.ErrorContext = createReply.ErrorContext
+
+						Return ror
+
+					End If
 
 				Next
 
@@ -227,7 +235,7 @@ Public Class SessionEventProxy
 								sqlupdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 							Else
 								sqlupdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-								sqlupdate.Parameters.AddWithValue("@LastSyncDateTime", SessionEventModel.LastSyncDateTime)
+								sqlupdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", SessionEventModel.LastSyncDateTime))
 							End If
 
 							Await sqlupdate.ExecuteNonQueryAsync
@@ -256,7 +264,7 @@ Public Class SessionEventProxy
 								sqlinsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 								sqlinsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 							Else
-								sqlinsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+								sqlinsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 								sqlinsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", SessionEventModel.LastSyncDateTime))
 							End If
 
@@ -268,7 +276,7 @@ Public Class SessionEventProxy
 							rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 							rc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlinsert)
 
-							Exit For
+							Return rc
 
 						End Try
 
@@ -283,6 +291,7 @@ Public Class SessionEventProxy
 				rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 				' The outer catch records the connection string instead of a command.
 				rc.ErrorContext.AdditionalInformation = "Connection String : " & dc.Connection.ConnectionString
+				Return rc
 
 			End Try
 
@@ -570,7 +579,7 @@ Public Class SessionEventProxy
 	Public Async Function GetSessionEventModelListBySessionIDAsync(
 								   SessionID As Guid) As Task(Of ServerModelListReplyContext(Of SessionEventModel))
 
-		Dim rq As String = String.Format("SessionID={0}" & vbTab & vbTab,
+		Dim rq As String = String.Format("SessionID={0}",
 										 SessionID)
 
 		Return Await GetModelListAsync(Of SessionEventModel)(
