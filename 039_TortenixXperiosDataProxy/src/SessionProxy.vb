@@ -69,7 +69,12 @@ Public Class SessionProxy
                         Dim clsSQL As List(Of String) = SessionModel.GetCreateSQLite(Me.UseMasterDatabase)
                         'Create the table
                         For Each strSQL As String In clsSQL
-                            LocalDatabase.ExecuteLocalSQL(strSQL, DBConnection.Connection)
+                            Dim createReply = LocalDatabase.ExecuteLocalSQL(strSQL, DBConnection.Connection)
+                            If createReply.Success = False Then
+                                rc.Success = createReply.Success
+                                rc.ErrorContext = createReply.ErrorContext
+                                Return rc
+                            End If
                         Next
                         rc.ReplyObject = False
                         Return rc
@@ -188,7 +193,7 @@ Public Class SessionProxy
                                     crtUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     crtUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    crtUpdate.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                                    crtUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{model.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
                                 Await crtUpdate.ExecuteNonQueryAsync
@@ -210,7 +215,7 @@ Public Class SessionProxy
                                     crtInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     crtInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    crtInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    crtInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     crtInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{model.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
@@ -219,9 +224,8 @@ Public Class SessionProxy
                                 rc.Success = False
                                 rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 rc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(crtInsert)
-                                ' An insert failure only leaves the loop, so the Commit below
-                                ' still keeps the rows written before it.
-                                Exit For
+                                ' Returning before the commit rolls back the rows written earlier in this batch.
+                                Return rc
                             End Try
                         End If
                     Next
@@ -229,10 +233,10 @@ Public Class SessionProxy
                     rc.Success = False
                     rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     rc.ErrorContext.AdditionalInformation = $"Connection String : {DBConnection.Connection.ConnectionString}"
+                    Return rc
                 End Try
 
-                ' This is reached after a completed loop, an insert failure, or an exception
-                ' caught by the outer handler. In every case rc carries the outcome.
+                ' Reached only when every model was written; the failure paths return before it.
                 tnx.Commit()
             End Using
         End Using
