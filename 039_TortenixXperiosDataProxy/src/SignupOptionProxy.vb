@@ -72,7 +72,12 @@ Public Class SignupOptionProxy
 				End If
 				Dim CreateSQLCommand = SignupOptionModel.GetCreateSQLite(UseMasterDatabase)
 				For Each CreateSQL In CreateSQLCommand
-					LocalDatabase.ExecuteLocalSQL(CreateSQL, LocalConnection.Connection)
+					Dim CreateReply = LocalDatabase.ExecuteLocalSQL(CreateSQL, LocalConnection.Connection)
+					If CreateReply.Success = False Then
+						ReturnValue.Success = CreateReply.Success
+						ReturnValue.ErrorContext = CreateReply.ErrorContext
+						Return ReturnValue
+					End If
 				Next
 				ReturnValue.ReplyObject = False
 			End If
@@ -177,7 +182,7 @@ Public Class SignupOptionProxy
 									UpdateSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
 								Else
 									UpdateSQLiteCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-									UpdateSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", SignupOptionModel.LastSyncDateTime)
+									UpdateSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{SignupOptionModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 								End If
 								Await UpdateSQLiteCommand.ExecuteNonQueryAsync
 							Catch ex As Exception
@@ -199,7 +204,7 @@ Public Class SignupOptionProxy
 									InsertSQLiteCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 									InsertSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
 								Else
-									InsertSQLiteCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+									InsertSQLiteCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
 									InsertSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{SignupOptionModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 								End If
 								Await InsertSQLiteCommand.ExecuteNonQueryAsync
@@ -207,10 +212,9 @@ Public Class SignupOptionProxy
 								ReturnValue.Success = False
 								ReturnValue.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString)
 								ReturnValue.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertSQLiteCommand)
-								' Exit For, unlike the Return used for select and update failures,
-								' still reaches Commit below. Rows written before the failing
-								' insert are therefore kept, and ReturnValue reports the failure.
-								Exit For
+								' Like the select and update failures, this returns before Commit, so
+								' rows written before the failing insert are rolled back.
+								Return ReturnValue
 							End Try
 						End If
 					Next
@@ -218,9 +222,9 @@ Public Class SignupOptionProxy
 					ReturnValue.Success = False
 					ReturnValue.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString)
 					ReturnValue.ErrorContext.AdditionalInformation = $"Connection String : {Connection.Connection.ConnectionString}"
+					Return ReturnValue
 				End Try
-				' This line is reached after a failed insert or an outer exception as well as on
-				' success. The failure is carried in ReturnValue, not by rolling back.
+				' Reached only when every model was written; the failure paths return before it.
 				Transaction.Commit()
 			End Using
 		End Using
