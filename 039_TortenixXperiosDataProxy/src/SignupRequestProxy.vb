@@ -87,7 +87,12 @@ Public Class SignupRequestProxy
                 Dim larrSQL As List(Of String) = SignupRequestModel.GetCreateSQLite(UseMasterDatabase)
 
                 For Each lstrSQL In larrSQL
-                    LocalDatabase.ExecuteLocalSQL(lstrSQL, larrConn.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(lstrSQL, larrConn.Connection)
+                    If Not createReply.Success Then
+                        lobjReplyContext.Success = False
+                        lobjReplyContext.ErrorContext = createReply.ErrorContext
+                        Return lobjReplyContext
+                    End If
                 Next
 
                 ' Tells the caller the table is new and empty.
@@ -274,7 +279,7 @@ Public Class SignupRequestProxy
                                             Updatesqlite.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                         Else
                                             Updatesqlite.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                            Updatesqlite.Parameters.AddWithValue("@LastSyncDateTime", lobjSignupRequestModel.LastSyncDateTime)
+                                            Updatesqlite.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", lobjSignupRequestModel.LastSyncDateTime))
                                         End If
 
                                         Try
@@ -304,7 +309,7 @@ Public Class SignupRequestProxy
                                             InsertSQLite.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                             InsertSQLite.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                         Else
-                                            InsertSQLite.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                            InsertSQLite.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             InsertSQLite.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", lobjSignupRequestModel.LastSyncDateTime))
                                         End If
 
@@ -314,7 +319,7 @@ Public Class SignupRequestProxy
                                             lobjServerContext.Success = False
                                             lobjServerContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                             lobjServerContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertSQLite)
-                                            Exit For
+                                            Return lobjServerContext
                                         End Try
 
                                     End If
@@ -326,10 +331,11 @@ Public Class SignupRequestProxy
                                 lobjServerContext.Success = False
                                 lobjServerContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 lobjServerContext.ErrorContext.AdditionalInformation = "Data Source : " & lobjDBConnection.Connection.DataSource
+                                Return lobjServerContext
                             End Try
 
-                            ' Reached after the loop completes or after the outer Catch records an
-                            ' error. The Returns inside the loop never get here.
+                            ' Reached only after the loop completes. The Returns inside the loop and in the
+                            ' outer Catch never get here.
                             SyncTransaction.Commit()
 
                         End Using
@@ -616,7 +622,7 @@ Public Class SignupRequestProxy
     Public Async Function GetSignupRequestModelListByContactIDAsync(ContactID As Guid) As Task(Of ServerModelListReplyContext(Of SignupRequestModel))
         Dim lstrParams As String
         Dim lobjReply As ServerModelListReplyContext(Of SignupRequestModel)
-        lstrParams = $"ContactID={ContactID}" & vbTab & vbTab
+        lstrParams = $"ContactID={ContactID}"
         lobjReply = Await GetModelListAsync(Of SignupRequestModel)("SignupRequest/GetSignupRequestModelListByContactID", lstrParams).ConfigureAwait(False)
         Return lobjReply
 
@@ -625,7 +631,7 @@ Public Class SignupRequestProxy
     Public Async Function GetSignupRequestModelListByCustomerIDAsync(CustomerID As Guid) As Task(Of ServerModelListReplyContext(Of SignupRequestModel))
         Dim lstrParams As String
         Dim lobjReply As ServerModelListReplyContext(Of SignupRequestModel)
-        lstrParams = $"CustomerID={CustomerID}" & vbTab & vbTab
+        lstrParams = $"CustomerID={CustomerID}"
         lobjReply = Await GetModelListAsync(Of SignupRequestModel)("SignupRequest/GetSignupRequestModelListByCustomerID", lstrParams).ConfigureAwait(False)
         Return lobjReply
 
@@ -634,7 +640,7 @@ Public Class SignupRequestProxy
     Public Async Function GetSignupRequestModelListByInterestSourceAsync(InterestSource As Guid) As Task(Of ServerModelListReplyContext(Of SignupRequestModel))
         Dim lstrParams As String
         Dim lobjReply As ServerModelListReplyContext(Of SignupRequestModel)
-        lstrParams = $"InterestSource={InterestSource}" & vbTab & vbTab
+        lstrParams = $"InterestSource={InterestSource}"
         lobjReply = Await GetModelListAsync(Of SignupRequestModel)("SignupRequest/GetSignupRequestModelListByInterestSource", lstrParams).ConfigureAwait(False)
         Return lobjReply
 
@@ -643,7 +649,7 @@ Public Class SignupRequestProxy
     Public Async Function GetSignupRequestModelListBySignupOptionAsync(SignupOption As Guid) As Task(Of ServerModelListReplyContext(Of SignupRequestModel))
         Dim lstrParams As String
         Dim lobjReply As ServerModelListReplyContext(Of SignupRequestModel)
-        lstrParams = $"SignupOption={SignupOption}" & vbTab & vbTab
+        lstrParams = $"SignupOption={SignupOption}"
         lobjReply = Await GetModelListAsync(Of SignupRequestModel)("SignupRequest/GetSignupRequestModelListBySignupOption", lstrParams).ConfigureAwait(False)
         Return lobjReply
 
