@@ -88,7 +88,12 @@ Public Class StudyItemProxy
                 'Create the table
                 Dim cmdList As List(Of String) = StudyItemModel.GetCreateSQLite(UseMasterDatabase)
                 For Each cmd As String In cmdList
-                    LocalDatabase.ExecuteLocalSQL(cmd, dbc.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(cmd, dbc.Connection)
+                    If CreateReply.Success = False Then
+                        ret.Success = False
+                        ret.ErrorContext = CreateReply.ErrorContext
+                        Return ret
+                    End If
                 Next
                 'table been created
                 ret.ReplyObject = False
@@ -196,7 +201,7 @@ Public Class StudyItemProxy
                                     Command.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     Command.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    Command.Parameters.AddWithValue("@LastSyncDateTime", syncStudyItemModel.LastSyncDateTime)
+                                    Command.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", syncStudyItemModel.LastSyncDateTime))
                                 End If
 
                                 Await Command.ExecuteNonQueryAsync
@@ -220,7 +225,7 @@ Public Class StudyItemProxy
                                     InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", syncStudyItemModel.LastSyncDateTime))
                                 End If
 
@@ -229,9 +234,8 @@ Public Class StudyItemProxy
                                 Ret.Success = False
                                 Ret.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod().ToString())
                                 Ret.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCmd)
-                                ' An insert failure stops the loop but still reaches the
-                                ' Commit below, so rows written before it are kept.
-                                Exit For
+                                ' Returning before the commit rolls back the rows written earlier in this batch.
+                                Return Ret
                             End Try
                         End If
                     Next
@@ -239,8 +243,8 @@ Public Class StudyItemProxy
                     Ret.Success = False
                     Ret.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod().ToString())
                     Ret.ErrorContext.AdditionalInformation = "Connection String : " & dbc.Connection.ConnectionString
+                    Return Ret
                 End Try
-                ' Commit also runs after the outer catch, with Ret already marked as failed.
                 transaction.Commit()
 
             End Using
@@ -453,12 +457,12 @@ Public Class StudyItemProxy
     End Function
 
     Public Async Function GetStudyItemModelListByLedgerCodeAsync(LedgerCode As Guid) As Task(Of ServerModelListReplyContext(Of StudyItemModel))
-        Dim args As String = String.Format("LedgerCode={0}" & vbTab & vbTab, LedgerCode)
+        Dim args As String = String.Format("LedgerCode={0}", LedgerCode)
         Return Await GetModelListAsync(Of StudyItemModel)("StudyItem/GetStudyItemModelListByLedgerCode", args).ConfigureAwait(False)
     End Function
 
     Public Async Function GetStudyItemModelListByStudyAsync(Study As Guid) As Task(Of ServerModelListReplyContext(Of StudyItemModel))
-        Dim args As String = String.Format("Study={0}" & vbTab & vbTab, Study)
+        Dim args As String = String.Format("Study={0}", Study)
         Return Await GetModelListAsync(Of StudyItemModel)("StudyItem/GetStudyItemModelListByStudy", args).ConfigureAwait(False)
     End Function
 
