@@ -91,7 +91,12 @@ Partial Public Class StudyMemberItemProxy
                 'create the table
                 Dim createStatements As List(Of String) = StudyMemberItemModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each cmd In createStatements
-                    LocalDatabase.ExecuteLocalSQL(cmd, db.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(cmd, db.Connection)
+                    If createReply.Success = False Then
+                        functionReturnValue.Success = False
+                        functionReturnValue.ErrorContext = createReply.ErrorContext
+                        Return functionReturnValue
+                    End If
                 Next
 
                 'set the return value to indicate that the table has been recreated
@@ -151,13 +156,13 @@ Partial Public Class StudyMemberItemProxy
     ''' for the local copy.
     ''' </summary>
     Public Async Function GetStudyMemberItemModelListByStudyMemberAsync(ByVal StudyMember As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
-        Dim customMethodParameters As String = String.Format("StudyMember={0}" & vbTab & vbTab, StudyMember)
+        Dim customMethodParameters As String = String.Format("StudyMember={0}", StudyMember)
         Dim modelReply As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByStudyMember", customMethodParameters).ConfigureAwait(False)
         Return modelReply
     End Function
 
     Public Async Function GetStudyMemberItemModelListBySubsidyAsync(ByVal Subsidy As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
-        Dim customMethodParameters As String = String.Format("Subsidy={0}" & vbTab & vbTab, Subsidy)
+        Dim customMethodParameters As String = String.Format("Subsidy={0}", Subsidy)
         Dim modelReply As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListBySubsidy", customMethodParameters).ConfigureAwait(False)
         Return modelReply
     End Function
@@ -179,31 +184,31 @@ Partial Public Class StudyMemberItemProxy
     End Function
 
     Public Async Function GetStudyMemberItemModelListByActivityPlanAsync(ByVal ActivityPlan As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
-        Dim customMethodParameters As String = String.Format("ActivityPlan={0}" & vbTab & vbTab, ActivityPlan)
+        Dim customMethodParameters As String = String.Format("ActivityPlan={0}", ActivityPlan)
         Dim modelReply As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByActivityPlan", customMethodParameters).ConfigureAwait(False)
         Return modelReply
     End Function
 
     Public Async Function GetStudyMemberItemModelListByBursary1Async(ByVal Bursary1 As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
-        Dim customMethodParameters As String = String.Format("Bursary1={0}" & vbTab & vbTab, Bursary1)
+        Dim customMethodParameters As String = String.Format("Bursary1={0}", Bursary1)
         Dim modelReply As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByBursary1", customMethodParameters).ConfigureAwait(False)
         Return modelReply
     End Function
 
     Public Async Function GetStudyMemberItemModelListByBursary2Async(ByVal Bursary2 As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
-        Dim customMethodParameters As String = String.Format("Bursary2={0}" & vbTab & vbTab, Bursary2)
+        Dim customMethodParameters As String = String.Format("Bursary2={0}", Bursary2)
         Dim modelReply As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByBursary2", customMethodParameters).ConfigureAwait(False)
         Return modelReply
     End Function
 
     Public Async Function GetStudyMemberItemModelListByRemissionAsync(ByVal Remission As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
-        Dim customMethodParameters As String = String.Format("Remission={0}" & vbTab & vbTab, Remission)
+        Dim customMethodParameters As String = String.Format("Remission={0}", Remission)
         Dim modelReply As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByRemission", customMethodParameters).ConfigureAwait(False)
         Return modelReply
     End Function
 
     Public Async Function GetStudyMemberItemModelListByStudyItemAsync(ByVal StudyItem As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
-        Dim customMethodParameters As String = String.Format("StudyItem={0}" & vbTab & vbTab, StudyItem)
+        Dim customMethodParameters As String = String.Format("StudyItem={0}", StudyItem)
         Dim modelReply As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByStudyItem", customMethodParameters).ConfigureAwait(False)
         Return modelReply
     End Function
@@ -436,7 +441,7 @@ Partial Public Class StudyMemberItemProxy
                                     updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     ' A local edit keeps the model's LastSyncDateTime, so the time
                                     ' of the last server sync is not moved forward by editing.
-                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
 
                                 Await updateCmd.ExecuteNonQueryAsync()
@@ -494,7 +499,7 @@ Partial Public Class StudyMemberItemProxy
                                 Else
                                     'record has been modified locally
                                     'Upload the modified record to the server
-                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
 
@@ -504,7 +509,7 @@ Partial Public Class StudyMemberItemProxy
                                 returnReply.Success = False
                                 returnReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 returnReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCmd)
-                                Exit For
+                                Return returnReply
                             End Try
 
                         End If
@@ -515,6 +520,7 @@ Partial Public Class StudyMemberItemProxy
                     returnReply.Success = False
                     returnReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     returnReply.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
+                    Return returnReply
                 End Try
 
                 transaction.Commit()
