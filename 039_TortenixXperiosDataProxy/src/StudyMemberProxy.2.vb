@@ -7,13 +7,13 @@ Partial Public Class StudyMemberProxy
     Inherits TortenixBaseProxy
 
     Public Async Function GetStudyMemberModelListByPupilIDAsync(PupilID As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberModel))
-        Dim Params = String.Format("PupilID={0}" & vbTab & vbTab, PupilID)
+        Dim Params = String.Format("PupilID={0}", PupilID)
 
         Return Await GetModelListAsync(Of StudyMemberModel)("StudyMember/GetStudyMemberModelListByPupilID", Params).ConfigureAwait(False)
     End Function
 
     Public Async Function GetStudyMemberModelListByStudyAsync(Study As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberModel))
-        Dim Params = String.Format("Study={0}" & vbTab & vbTab, Study)
+        Dim Params = String.Format("Study={0}", Study)
 
         Return Await GetModelListAsync(Of StudyMemberModel)("StudyMember/GetStudyMemberModelListByStudy", Params).ConfigureAwait(False)
     End Function
@@ -69,7 +69,7 @@ Partial Public Class StudyMemberProxy
     Public Async Function UpdateStudyMemberToSyncAsync(RecordInSync As Boolean, StudyMemberModel As StudyMemberModel) As Task(Of ServerReplyContext)
         ' A single model is wrapped in a one-item list so it uses the same path as list
         ' updates.
-        Return Await UpdateStudyMemberListToSyncAsync(RecordInSync, New List(Of StudyMemberModel) From {StudyMemberModel})
+        Return Await UpdateStudyMemberListToSyncAsync(RecordInSync, New List(Of StudyMemberModel) From {StudyMemberModel}).ConfigureAwait(False)
     End Function
 
 End Class
