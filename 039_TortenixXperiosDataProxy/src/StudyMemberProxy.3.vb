@@ -126,7 +126,7 @@ Partial Public Class StudyMemberProxy
                                     UpdateStudyMemberCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     UpdateStudyMemberCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    UpdateStudyMemberCommand.Parameters.AddWithValue("@LastSyncDateTime", StudyMemberModel.LastSyncDateTime)
+                                    UpdateStudyMemberCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", StudyMemberModel.LastSyncDateTime))
                                 End If
                                 Await UpdateStudyMemberCommand.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -170,7 +170,7 @@ Partial Public Class StudyMemberProxy
                                     InsertStudyMemberCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     InsertStudyMemberCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    InsertStudyMemberCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    InsertStudyMemberCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     InsertStudyMemberCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", StudyMemberModel.LastSyncDateTime))
                                 End If
                                 Await InsertStudyMemberCommand.ExecuteNonQueryAsync
@@ -178,7 +178,7 @@ Partial Public Class StudyMemberProxy
                                 serverReplyContext.Success = False
                                 serverReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 serverReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertStudyMemberCommand)
-                                Exit For
+                                Return serverReplyContext
                             End Try
                         End If
                     Next
@@ -189,6 +189,7 @@ Partial Public Class StudyMemberProxy
                     serverReplyContext.Success = False
                     serverReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     serverReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & dbConnection.Connection.ConnectionString
+                    Return serverReplyContext
                 End Try
                 dbTransaction.Commit()
             End Using
