@@ -17,17 +17,17 @@ Partial Public Class StudyMemberProxy
     End Function
 
     Public Async Function GetStudyMemberModelListByPreviousStudyMemberAsync(PreviousStudyMember As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberModel))
-        Dim searchCriteria = String.Format("PreviousStudyMember={0}" & vbTab & vbTab, PreviousStudyMember)
+        Dim searchCriteria = String.Format("PreviousStudyMember={0}", PreviousStudyMember)
         Return Await Me.GetModelListAsync(Of StudyMemberModel)("StudyMember/GetStudyMemberModelListByPreviousStudyMember", searchCriteria).ConfigureAwait(False)
     End Function
 
     Public Async Function GetStudyMemberModelListByAuditionApplicantAsync(AuditionApplicant As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberModel))
-        Dim searchCriteria = String.Format("AuditionApplicant={0}" & vbTab & vbTab, AuditionApplicant)
+        Dim searchCriteria = String.Format("AuditionApplicant={0}", AuditionApplicant)
         Return Await Me.GetModelListAsync(Of StudyMemberModel)("StudyMember/GetStudyMemberModelListByAuditionApplicant", searchCriteria).ConfigureAwait(False)
     End Function
 
     Public Async Function GetStudyMemberModelListByDebtorAsync(Debtor As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberModel))
-        Dim searchCriteria = String.Format("Debtor={0}" & vbTab & vbTab, Debtor)
+        Dim searchCriteria = String.Format("Debtor={0}", Debtor)
         Return Await Me.GetModelListAsync(Of StudyMemberModel)("StudyMember/GetStudyMemberModelListByDebtor", searchCriteria).ConfigureAwait(False)
     End Function
 
