@@ -128,7 +128,13 @@ Partial Public Class StudyMemberProxy
                 ' The create statements are asked for with the same master flag, so they target
                 ' the same table name as TableName.
                 For Each s As String In Models.StudyMemberModel.GetCreateSQLite(UseMasterDatabase)
-                    LocalDatabase.ExecuteLocalSQL(s, DB.Connection)
+                    Dim resultCreate As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(s, DB.Connection)
+                    If Not resultCreate.Success Then
+                        xReply.Success = False
+                        xReply.ErrorContext = resultCreate.ErrorContext
+
+                        Return xReply
+                    End If
                 Next
 
                 xReply.ReplyObject = False
@@ -244,7 +250,7 @@ Partial Public Class StudyMemberProxy
     ''' <param name="InvoiceTransID">The Invoice TransID</param>
     ''' <returns>ServerModelListReplyContext(Of StudyMemberModel)</returns>
     Public Async Function GetStudyMemberModelListByInvoiceTransIDAsync(InvoiceTransID As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberModel))
-        Dim xPost As String = String.Format("InvoiceTransID={0}		", InvoiceTransID)
+        Dim xPost As String = String.Format("InvoiceTransID={0}", InvoiceTransID)
 
         Return Await GetModelListAsync(Of StudyMemberModel)("StudyMember/GetStudyMemberModelListByInvoiceTransID", xPost).ConfigureAwait(False)
     End Function
@@ -255,7 +261,7 @@ Partial Public Class StudyMemberProxy
     ''' <param name="LeaveReason">The Leave Reason ID</param>
     ''' <returns>ServerModelListReplyContext(Of StudyMemberModel)</returns>
     Public Async Function GetStudyMemberModelListByLeaveReasonAsync(LeaveReason As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberModel))
-        Dim xPost As String = String.Format("LeaveReason={0}		", LeaveReason)
+        Dim xPost As String = String.Format("LeaveReason={0}", LeaveReason)
 
         Return Await GetModelListAsync(Of StudyMemberModel)("StudyMember/GetStudyMemberModelListByLeaveReason", xPost).ConfigureAwait(False)
     End Function
