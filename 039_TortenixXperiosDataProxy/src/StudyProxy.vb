@@ -67,7 +67,12 @@ Public Class StudyProxy
                 End If
                 Dim cmds = StudyModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each cmd As String In cmds
-                    LocalDatabase.ExecuteLocalSQL(cmd, dbContext.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(cmd, dbContext.Connection)
+                    If Not createReply.Success Then
+                        localReply.Success = False
+                        localReply.ErrorContext = createReply.ErrorContext
+                        Return localReply
+                    End If
                 Next
                 ' A False ReplyObject tells the caller the table was created empty and needs a
                 ' full resync; True means the table was already current.
@@ -191,7 +196,7 @@ Public Class StudyProxy
                                     updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now()))
                                 Else
                                     updateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now()))
-                                    updateCommand.Parameters.AddWithValue("@LastSyncDateTime", StudyModel.LastSyncDateTime)
+                                    updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", StudyModel.LastSyncDateTime))
                                 End If
                                 Await updateCommand.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -221,7 +226,7 @@ Public Class StudyProxy
                                     insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now()))
                                 Else
-                                    insertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now())
+                                    insertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now()))
                                     insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", StudyModel.LastSyncDateTime))
                                 End If
                                 Await insertCommand.ExecuteNonQueryAsync
@@ -229,7 +234,7 @@ Public Class StudyProxy
                                 localReply.Success = False
                                 localReply.ErrorContext = GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString)
                                 localReply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(insertCommand)
-                                Exit For
+                                Return localReply
                             End Try
                         End If
 
@@ -239,6 +244,7 @@ Public Class StudyProxy
                     localReply.Success = False
                     localReply.ErrorContext = GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString)
                     localReply.ErrorContext.AdditionalInformation = "Connection String : " & cn.Connection.ConnectionString
+                    Return localReply
                 End Try
 
 
@@ -476,19 +482,19 @@ Public Class StudyProxy
 
 
     Public Async Function GetStudyModelListByAcademicYearAsync(AcademicYear As Guid, StudyDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of StudyModel))
-        Dim parameters As String = $"AcademicYear={AcademicYear}&StudyDependantsMask={StudyDependantsMask}		"
+        Dim parameters As String = $"AcademicYear={AcademicYear}&StudyDependantsMask={StudyDependantsMask}"
         Dim reply As ServerModelListReplyContext(Of StudyModel) = Await GetModelListAsync(Of StudyModel)("Study/GetStudyModelListByAcademicYear", parameters).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetStudyModelListByServiceTypeAsync(ServiceType As Guid, StudyDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of StudyModel))
-        Dim parameters As String = $"ServiceType={ServiceType}&StudyDependantsMask={StudyDependantsMask}		"
+        Dim parameters As String = $"ServiceType={ServiceType}&StudyDependantsMask={StudyDependantsMask}"
         Dim reply As ServerModelListReplyContext(Of StudyModel) = Await GetModelListAsync(Of StudyModel)("Study/GetStudyModelListByServiceType", parameters).ConfigureAwait(False)
         Return reply
     End Function
 
     Public Async Function GetStudyModelListByVATCodeAsync(VATCode As Guid, StudyDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of StudyModel))
-        Dim parameters As String = $"VATCode={VATCode}&StudyDependantsMask={StudyDependantsMask}		"
+        Dim parameters As String = $"VATCode={VATCode}&StudyDependantsMask={StudyDependantsMask}"
         Dim reply As ServerModelListReplyContext(Of StudyModel) = Await GetModelListAsync(Of StudyModel)("Study/GetStudyModelListByVATCode", parameters).ConfigureAwait(False)
         Return reply
     End Function
