@@ -83,7 +83,12 @@ Public Class SubjectLanguageProxy
 
                 Dim m_Sql As List(Of String) = SubjectLanguageModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sql As String In m_Sql
-                    LocalDatabase.ExecuteLocalSQL(sql, DBConn.Connection)
+                    Dim m_CreateResponse = LocalDatabase.ExecuteLocalSQL(sql, DBConn.Connection)
+                    If m_CreateResponse.Success = False Then
+                        m_ReturnContext.Success = False
+                        m_ReturnContext.ErrorContext = m_CreateResponse.ErrorContext
+                        Return m_ReturnContext
+                    End If
                 Next
                 m_ReturnContext.ReplyObject = False
             End If
@@ -198,7 +203,7 @@ Public Class SubjectLanguageProxy
                                     updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", SubjectLanguageObj.LastSyncDateTime)
+                                    updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", SubjectLanguageObj.LastSyncDateTime))
                                 End If
                                 Try
                                     Await updateCmd.ExecuteNonQueryAsync()
@@ -219,7 +224,7 @@ Public Class SubjectLanguageProxy
                                     insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    insertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", SubjectLanguageObj.LastSyncDateTime))
                                 End If
                                 Try
@@ -228,7 +233,7 @@ Public Class SubjectLanguageProxy
                                     m_ReturnContext.Success = False
                                     m_ReturnContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                     m_ReturnContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCmd)
-                                    Exit For
+                                    Return m_ReturnContext
                                 End Try
                             End If
 
@@ -238,7 +243,7 @@ Public Class SubjectLanguageProxy
                     m_ReturnContext.Success = False
                     m_ReturnContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     m_ReturnContext.ErrorContext.AdditionalInformation = "Connection String : " & DBConn.Connection.ConnectionString
-                    Exit Try
+                    Return m_ReturnContext
                 End Try
                 DBTrans.Commit()
             End Using
@@ -429,11 +434,11 @@ Public Class SubjectLanguageProxy
     End Function
 
     Public Async Function GetSubjectLanguageModelListByLanguageAsync(Language As Guid) As Task(Of ServerModelListReplyContext(Of SubjectLanguageModel))
-        Dim m_Params As String = String.Format("Language={0}" & vbTab & vbTab, Language)
+        Dim m_Params As String = String.Format("Language={0}", Language)
         Return Await GetModelListAsync(Of SubjectLanguageModel)("SubjectLanguage/GetSubjectLanguageModelListByLanguage", m_Params).ConfigureAwait(False)
     End Function
     Public Async Function GetSubjectLanguageModelListBySubjectAsync(Subject As Guid) As Task(Of ServerModelListReplyContext(Of SubjectLanguageModel))
-        Dim m_Params As String = String.Format("Subject={0}" & vbTab & vbTab, Subject)
+        Dim m_Params As String = String.Format("Subject={0}", Subject)
         Return Await GetModelListAsync(Of SubjectLanguageModel)("SubjectLanguage/GetSubjectLanguageModelListBySubject", m_Params).ConfigureAwait(False)
     End Function
     Public Async Function GetSubjectLanguageModelListBySubjectSubjectLanguageAsync(Subject As Guid, SubjectLanguage As Guid) As Task(Of ServerModelListReplyContext(Of SubjectLanguageModel))
