@@ -71,7 +71,13 @@ Public Class SubjectProxy
                 Dim grec = SubjectModel.GetCreateSQLite(UseMasterDatabase)
                 ' The create statements run in list order on the same connection.
                 For Each s In grec
-                    LocalDatabase.ExecuteLocalSQL(s, dbc.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(s, dbc.Connection)
+                    If createReply.Success = False Then
+                        Reply.Success = False
+                        Reply.ErrorContext = createReply.ErrorContext
+
+                        Return (Reply)
+                    End If
                 Next
 
                 ' False tells the caller the table was just created empty, so local data must be
@@ -176,7 +182,7 @@ Public Class SubjectProxy
                                     uCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     uCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    uCommand.Parameters.AddWithValue("@LastSyncDateTime", SubjectModel.LastSyncDateTime)
+                                    uCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", SubjectModel.LastSyncDateTime))
                                 End If
 
                                 Await uCommand.ExecuteNonQueryAsync
@@ -210,7 +216,7 @@ Public Class SubjectProxy
                                 Reply.Success = False
                                 Reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                 Reply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(iCommand)
-                                Exit For
+                                Return Reply
                             End Try
 
                         End If
@@ -219,6 +225,7 @@ Public Class SubjectProxy
                     Reply.Success = False
                     Reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                     Reply.ErrorContext.AdditionalInformation = "Connection String : " & dbc.Connection.ConnectionString
+                    Return Reply
                 End Try
 
                 tReply.Commit()
@@ -429,7 +436,7 @@ Public Class SubjectProxy
 
 
     Public Async Function GetSubjectModelListByResourceGroupAsync(ResourceGroup As Guid, SubjectDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of SubjectModel))
-        Dim Params As String = String.Format("ResourceGroup={0}&SubjectDependantsMask={1}" & vbTab & vbTab, ResourceGroup, SubjectDependantsMask)
+        Dim Params As String = String.Format("ResourceGroup={0}&SubjectDependantsMask={1}", ResourceGroup, SubjectDependantsMask)
         Return Await GetModelListAsync(Of SubjectModel)("Subject/GetSubjectModelListByResourceGroup", Params).ConfigureAwait(False)
     End Function
 
