@@ -76,7 +76,12 @@ Public Class SubsidyProxy
                 ' there and needs the version above raised.
                 Dim createSQL As List(Of String) = SubsidyModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each sql As String In createSQL
-                    LocalDatabase.ExecuteLocalSQL(sql, conn.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(sql, conn.Connection)
+                    If Not createReply.Success Then
+                        reply.Success = False
+                        reply.ErrorContext = createReply.ErrorContext
+                        Return reply
+                    End If
                 Next
                 reply.ReplyObject = False
             End If
@@ -237,7 +242,7 @@ Public Class SubsidyProxy
                                     sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     sqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", SubsidyModel.LastSyncDateTime)
+                                    sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", SubsidyModel.LastSyncDateTime))
                                 End If
                                 Await sqlUpdate.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -270,7 +275,7 @@ Public Class SubsidyProxy
                                     sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", SubsidyModel.LastSyncDateTime))
                                 End If
                                 Await sqlInsert.ExecuteNonQueryAsync
@@ -278,7 +283,7 @@ Public Class SubsidyProxy
                                 reply.Success = False
                                 reply.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                 reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlInsert)
-                                Exit For
+                                Return reply
                             End Try
                         End If
                     Next
@@ -286,6 +291,7 @@ Public Class SubsidyProxy
                     reply.Success = False
                     reply.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                     reply.ErrorContext.AdditionalInformation = "Connection String : " & conn.Connection.ConnectionString
+                    Return reply
                 End Try
                 trans.Commit()
             End Using
@@ -486,7 +492,7 @@ Public Class SubsidyProxy
 
     'Subsidy Extensions
     Public Async Function GetSubsidyModelListBySchoolIDAsync(SchoolID As Guid) As Task(Of ServerModelListReplyContext(Of SubsidyModel))
-        Dim args As String = $"SchoolID={SchoolID}" & vbTab & vbTab
+        Dim args As String = $"SchoolID={SchoolID}"
         Return Await Me.GetModelListAsync(Of SubsidyModel)("Subsidy/GetSubsidyModelListBySchoolID", args).ConfigureAwait(False)
     End Function
     ''' <summary>
