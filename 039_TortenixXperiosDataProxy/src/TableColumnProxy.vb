@@ -84,7 +84,12 @@ Public Class TableColumnProxy
             Dim Commands = TableColumnModel.GetCreateSQLite(UseMasterDatabase)
 
             For Each cmdText In Commands
-                LocalDatabase.ExecuteLocalSQL(cmdText, LocalConnection.Connection)
+                Dim CreateReply = LocalDatabase.ExecuteLocalSQL(cmdText, LocalConnection.Connection)
+                If CreateReply.Success = False Then
+                    Ret.Success = False
+                    Ret.ErrorContext = CreateReply.ErrorContext
+                    Return Ret
+                End If
             Next
 
         End Using
@@ -216,7 +221,7 @@ Public Class TableColumnProxy
                                     UPDATE_cmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     ' Keeps the model's earlier sync time, so the row still reads
                                     ' as changed since that sync.
-                                    UPDATE_cmd.Parameters.AddWithValue("@LastSyncDateTime", TableColumnModel.LastSyncDateTime)
+                                    UPDATE_cmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", TableColumnModel.LastSyncDateTime))
                                 End If
                                 Await UPDATE_cmd.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -242,7 +247,7 @@ Public Class TableColumnProxy
                                     Insert_cmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     Insert_cmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    Insert_cmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    Insert_cmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     Insert_cmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", TableColumnModel.LastSyncDateTime))
                                 End If
                                 Await Insert_cmd.ExecuteNonQueryAsync()
@@ -250,11 +255,9 @@ Public Class TableColumnProxy
                                 ReplyContext.Success = False
                                 ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 ReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(Insert_cmd)
-                                ' An insert failure only leaves the loop, and Commit below still
-                                ' runs, so rows written before it are kept. Select and update
-                                ' failures return before Commit, and disposing the uncommitted
-                                ' transaction rolls their work back.
-                                Exit For
+                                ' Like the select and update failures, an insert failure returns before
+                                ' Commit, and disposing the uncommitted transaction rolls the batch back.
+                                Return ReplyContext
 
                             End Try
 
@@ -266,10 +269,9 @@ Public Class TableColumnProxy
                     ReplyContext.Success = False
                     ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalConnection.Connection.ConnectionString
+                    Return ReplyContext
                 End Try
 
-                ' Also reached after the outer catch, so whatever was written before the exception
-                ' is kept.
                 Tran.Commit()
 
             End Using
@@ -538,7 +540,7 @@ Public Class TableColumnProxy
 
     Public Async Function GetTableColumnByTableIDColumnNameAsync(TableID As System.Guid, ColumnName As String, TableColumnDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TableColumnModel))
 
-        Dim Predicate As String = String.Format("TableID={0}&ColumnName={1}&TableColumnDependantsMask={2}", TableID, ColumnName, TableColumnDependantsMask)
+        Dim Predicate As String = String.Format("TableID={0}&ColumnName={1}&TableColumnDependantsMask={2}", TableID, Uri.EscapeDataString(If(ColumnName, String.Empty)), TableColumnDependantsMask)
         Dim ResponseContext = Await GetListAsync(Of TableColumnModel)("TableColumn/GetTableColumnByTableIDColumnName", Predicate).ConfigureAwait(False)
         Return ResponseContext
 
