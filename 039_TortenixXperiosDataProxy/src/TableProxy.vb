@@ -74,7 +74,12 @@ Public Class TableProxy
 
                 Dim tSyncSchedulesTableSQLite As List(Of String) = TableModel.GetCreateSQLite(MyBase.UseMasterDatabase)
                 For Each tSQL In tSyncSchedulesTableSQLite
-                    ExecuteLocalSQL(tSQL, tDatabaseConnection.Connection)
+                    Dim createReply As ServerReplyContext = ExecuteLocalSQL(tSQL, tDatabaseConnection.Connection)
+                    If Not (createReply.Success) Then
+                        tobjCRC.Success = createReply.Success
+                        tobjCRC.ErrorContext = createReply.ErrorContext
+                        Return tobjCRC
+                    End If
                 Next
             End If
         End Using
@@ -199,7 +204,7 @@ Public Class TableProxy
                                                 ' locally. The last sync time is kept from the
                                                 ' model.
                                                 sdrCommandUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                                sdrCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", tobjItem.LastSyncDateTime)
+                                                sdrCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", tobjItem.LastSyncDateTime))
                                             End If
                                             Await sdrCommandUpdate.ExecuteNonQueryAsync
                                         Catch ex As Exception
@@ -221,7 +226,7 @@ Public Class TableProxy
                                                 sdrCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 sdrCommandInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             Else
-                                                sdrCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                                sdrCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                                 sdrCommandInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", tobjItem.LastSyncDateTime))
                                             End If
                                             Await sdrCommandInsert.ExecuteNonQueryAsync
@@ -229,7 +234,7 @@ Public Class TableProxy
                                             tobjCR.Success = False
                                             tobjCR.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             tobjCR.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sdrCommandInsert)
-                                            Exit For
+                                            Return tobjCR
                                         End Try
                                     End If
 
@@ -238,6 +243,7 @@ Public Class TableProxy
                                 tobjCR.Success = False
                                 tobjCR.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 tobjCR.ErrorContext.AdditionalInformation = "Connection String : " & tDBConnection.Connection.ConnectionString
+                                Return tobjCR
                             End Try
                         End Using
                     End Using
@@ -447,7 +453,7 @@ Public Class TableProxy
         Return Await GetListAsync(Of TableModel)("Table/GetTableByTableID", tstrParameters).ConfigureAwait(False)
     End Function
     Public Async Function GetTableByTableNameAsync(ByVal TableName As String, ByVal TableDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TableModel))
-        Dim tstrParameters As String = String.Format("TableName={0}&TableDependantsMask={1}", TableName, TableDependantsMask)
+        Dim tstrParameters As String = String.Format("TableName={0}&TableDependantsMask={1}", Uri.EscapeDataString(If(TableName, String.Empty)), TableDependantsMask)
         Return Await GetListAsync(Of TableModel)("Table/GetTableByTableName", tstrParameters).ConfigureAwait(False)
     End Function
 
