@@ -72,7 +72,12 @@ Public Class TaskItemProxy
                 End If
                 Dim Sql As List(Of String) = TaskItemModel.GetCreateSQLite(UseMasterDatabase)
                 For Each Line In Sql
-                    LocalDatabase.ExecuteLocalSQL(Line, DbConn.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(Line, DbConn.Connection)
+                    If Not createReply.Success Then
+                        m.Success = False
+                        m.ErrorContext = createReply.ErrorContext
+                        Return m
+                    End If
                 Next
                 m.ReplyObject = False
             End If
@@ -255,7 +260,7 @@ Public Class TaskItemProxy
                                     comm_InsSet.Parameters.AddWithValue("@ModifiedDateTime",
                                                                                     String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}",
                                                                                                   Date.Now))
-                                    comm_InsSet.Parameters.AddWithValue("@LastSyncDateTime", TaskItemModel.LastSyncDateTime)
+                                    comm_InsSet.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", TaskItemModel.LastSyncDateTime))
                                 End If
 
                                 Await comm_InsSet.ExecuteNonQueryAsync
@@ -287,7 +292,7 @@ Public Class TaskItemProxy
                                                                                   String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}",
                                                                                                 Date.Now))
                                 Else
-                                    comm_Ins.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    comm_Ins.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     comm_Ins.Parameters.AddWithValue("@LastSyncDateTime",
                                                                                   String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}",
                                                                                                 TaskItemModel.LastSyncDateTime))
@@ -297,19 +302,18 @@ Public Class TaskItemProxy
                                 m.Success = False
                                 m.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 m.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(comm_Ins)
-                                ' This leaves the loop instead of returning, so Commit below still
-                                ' runs. Rows written before the failing insert are kept, and
-                                ' Success is False.
-                                Exit For
+                                ' Returning before the commit rolls back the rows written earlier in this batch.
+                                Return m
                             End Try
                         End If
                     Next
                 Catch ex As Exception
                     ' Errors from outside the per-row handlers record the connection string.
-                    ' Commit still runs afterwards.
+                    ' The method then returns before Commit.
                     m.Success = False
                     m.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     m.ErrorContext.AdditionalInformation = "Connection String : " & DbConn.Connection.ConnectionString
+                    Return m
                 End Try
                 'Finish and Commit Transaction
                 Transaction.Commit()
@@ -547,21 +551,21 @@ Public Class TaskItemProxy
     End Function
 
     Public Async Function GetTaskItemModelListByRaisedByContactIDAsync(RaisedByContactID As Guid) As Task(Of ServerModelListReplyContext(Of TaskItemModel))
-        Dim Parameters = String.Format("RaisedByContactID={0}" & vbTab & vbTab, RaisedByContactID)
+        Dim Parameters = String.Format("RaisedByContactID={0}", RaisedByContactID)
         Return Await GetModelListAsync(Of TaskItemModel)("TaskItem/GetTaskItemModelListByRaisedByContactID", Parameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetTaskItemModelListByRelatesToContactIDAsync(RelatesToContactID As Guid) As Task(Of ServerModelListReplyContext(Of TaskItemModel))
-        Dim Parameters = String.Format("RelatesToContactID={0}" & vbTab & vbTab, RelatesToContactID)
+        Dim Parameters = String.Format("RelatesToContactID={0}", RelatesToContactID)
         Return Await GetModelListAsync(Of TaskItemModel)("TaskItem/GetTaskItemModelListByRelatesToContactID", Parameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetTaskItemModelListByCompletedByContactIDAsync(CompletedByContactID As Guid) As Task(Of ServerModelListReplyContext(Of TaskItemModel))
-        Dim Parameters = String.Format("CompletedByContactID={0}" & vbTab & vbTab, CompletedByContactID)
+        Dim Parameters = String.Format("CompletedByContactID={0}", CompletedByContactID)
         Return Await GetModelListAsync(Of TaskItemModel)("TaskItem/GetTaskItemModelListByCompletedByContactID", Parameters).ConfigureAwait(False)
     End Function
     Public Async Function GetTaskItemModelListByAssignedToContactIDAsync(AssignedToContactID As Guid) As Task(Of ServerModelListReplyContext(Of TaskItemModel))
-        Dim Parameters = String.Format("AssignedToContactID={0}" & vbTab & vbTab, AssignedToContactID)
+        Dim Parameters = String.Format("AssignedToContactID={0}", AssignedToContactID)
         Return Await GetModelListAsync(Of TaskItemModel)("TaskItem/GetTaskItemModelListByAssignedToContactID", Parameters).ConfigureAwait(False)
     End Function
 
