@@ -88,10 +88,14 @@ Public Class TaskResultProxy
 
                 ' Recreate table.
                 Dim TableSQLStatements As List(Of String) = TaskResultModel.GetCreateSQLite(UseMasterDatabase)
-                ' The create statements run in list order. Their replies are not inspected, so
-                ' Reply stays successful either way.
+                ' The create statements run in list order; the first failure is returned.
                 For Each SQLStatement As String In TableSQLStatements
-                    LocalDatabase.ExecuteLocalSQL(SQLStatement, Connection.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQLStatement, Connection.Connection)
+                    If CreateReply.Success = False Then
+                        Reply.Success = False
+                        Reply.ErrorContext = CreateReply.ErrorContext
+                        Return Reply
+                    End If
                 Next
 
                 ' Update reply to show table has been updated.
@@ -386,7 +390,7 @@ Public Class TaskResultProxy
                                     SqlUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     SqlUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    SqlUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", TaskResultModel.LastSyncDateTime)
+                                    SqlUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", TaskResultModel.LastSyncDateTime))
                                 End If
                                 Await SqlUpdateCommand.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -416,9 +420,7 @@ Public Class TaskResultProxy
                                     SqlInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     SqlInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    ' Unlike the update branch, the insert passes DateTime.Now
-                                    ' itself rather than the formatted string.
-                                    SqlInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    SqlInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     SqlInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", TaskResultModel.LastSyncDateTime))
                                 End If
                                 Await SqlInsertCommand.ExecuteNonQueryAsync
@@ -426,10 +428,8 @@ Public Class TaskResultProxy
                                 Reply.Success = False
                                 Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
                                 Reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SqlInsertCommand)
-                                ' An insert failure leaves the loop instead of returning. The
-                                ' commit below still runs, so rows written before the failure are
-                                ' kept.
-                                Exit For
+                                ' Returning before the commit rolls back the rows written earlier in this batch.
+                                Return Reply
                             End Try
 
                         End If
@@ -439,10 +439,9 @@ Public Class TaskResultProxy
                     Reply.Success = False
                     Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
                     Reply.ErrorContext.AdditionalInformation = "Connection String : " & Connection.Connection.ConnectionString
+                    Return Reply
                 End Try
 
-                ' Runs after any caught failure that did not return, so partial work in this path
-                ' is committed.
                 Transaction.Commit()
             End Using
         End Using
@@ -642,7 +641,7 @@ Public Class TaskResultProxy
 
     Public Async Function GetTaskResultModelListByRegisterKeyAsync(RegisterKey As Guid) As Task(Of ServerModelListReplyContext(Of TaskResultModel))
 
-        Dim Predicate As String = $"RegisterKey={RegisterKey}{vbTab}{vbTab}"
+        Dim Predicate As String = $"RegisterKey={RegisterKey}"
         Return Await GetModelListAsync(Of TaskResultModel)("TaskResult/GetTaskResultModelListByRegisterKey", Predicate).ConfigureAwait(False)
 
     End Function
