@@ -81,7 +81,13 @@ Public Class TeacherActivityProxy
 				Dim sCreateSQL As List(Of String) = TeacherActivityModel.GetCreateSQLite(UseMasterDatabase)
 
 				For Each sSQL In sCreateSQL
-					LocalDatabase.ExecuteLocalSQL(sSQL, oConnection.Connection)
+					Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sSQL, oConnection.Connection)
+					If createReply.Success = False Then
+						sReply.Success = False
+						sReply.ErrorContext = createReply.ErrorContext
+
+						Return sReply
+					End If
 				Next
 
 				sReply.ReplyObject = False
@@ -236,7 +242,7 @@ Public Class TeacherActivityProxy
 												insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 											Else
 												insertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-												insertCommand.Parameters.AddWithValue("@LastSyncDateTime", obj.LastSyncDateTime)
+												insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", obj.LastSyncDateTime))
 											End If
 
 											Await insertCommand.ExecuteNonQueryAsync
@@ -259,7 +265,7 @@ Public Class TeacherActivityProxy
 												updateCommand.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
 												updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 											Else
-												updateCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+												updateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 												updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", obj.LastSyncDateTime))
 											End If
 
@@ -268,10 +274,8 @@ Public Class TeacherActivityProxy
 											sReply.Success = False
 											sReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
 											sReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(updateCommand)
-											' Unlike the other failures this stops the loop
-											' without returning, so the commit below still runs
-											' and rows written for earlier models stay.
-											Exit For
+											' Returning before the commit rolls back the rows written earlier in this batch.
+											Return sReply
 										End Try
 									End If
 								Next
@@ -279,10 +283,9 @@ Public Class TeacherActivityProxy
 								sReply.Success = False
 								sReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
 								sReply.ErrorContext.AdditionalInformation = $"Connection String : {oConnection.Connection.ConnectionString}"
+								Return sReply
 
 							End Try
-							' Also runs after the outer catch, keeping whatever was written
-							' before the error.
 							Transaction.Commit()
 						End Using
 					End Using
@@ -504,17 +507,17 @@ Public Class TeacherActivityProxy
 		Return Await GetModelAsync(Of TeacherActivityModel)("TeacherActivity", sParameters).ConfigureAwait(False)
 	End Function
 	Public Async Function GetTeacherActivityModelListByActivityAsync(Activity As Guid) As Task(Of ServerModelListReplyContext(Of TeacherActivityModel))
-		Dim sParameters As String = $"Activity={Activity}" & vbTab & vbTab
+		Dim sParameters As String = $"Activity={Activity}"
 
 		Return Await GetModelListAsync(Of TeacherActivityModel)("TeacherActivity/GetTeacherActivityModelListByActivity", sParameters).ConfigureAwait(False)
 	End Function
 	Public Async Function GetTeacherActivityModelListByToAssessmentAsync(ToAssessment As Guid) As Task(Of ServerModelListReplyContext(Of TeacherActivityModel))
-		Dim sParameters As String = $"ToAssessment={ToAssessment}" & vbTab & vbTab
+		Dim sParameters As String = $"ToAssessment={ToAssessment}"
 
 		Return Await GetModelListAsync(Of TeacherActivityModel)("TeacherActivity/GetTeacherActivityModelListByToAssessment", sParameters).ConfigureAwait(False)
 	End Function
 	Public Async Function GetTeacherActivityModelListByTeacherIDAsync(TeacherID As Guid) As Task(Of ServerModelListReplyContext(Of TeacherActivityModel))
-		Dim sParameters As String = $"TeacherID={TeacherID}" & vbTab & vbTab
+		Dim sParameters As String = $"TeacherID={TeacherID}"
 
 		Return Await GetModelListAsync(Of TeacherActivityModel)("TeacherActivity/GetTeacherActivityModelListByTeacherID", sParameters).ConfigureAwait(False)
 	End Function
