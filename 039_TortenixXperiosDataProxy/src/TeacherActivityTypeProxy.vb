@@ -76,7 +76,12 @@ Partial Public Class TeacherActivityTypeProxy
             Dim SQL = Tortenix.Xperios.Models.TeacherActivityTypeModel.GetCreateSQLite(UseMasterDatabase)
 
             For Each s In SQL
-                LocalDatabase.ExecuteLocalSQL(s, ld.Connection)
+                Dim createReply = LocalDatabase.ExecuteLocalSQL(s, ld.Connection)
+                If Not createReply.Success Then
+                    ReplyContext.Success = False
+                    ReplyContext.ErrorContext = createReply.ErrorContext
+                    Return ReplyContext
+                End If
             Next
             ' False tells the caller the table was just built, so rows cached before the drop
             ' are gone. True means it was already current.
@@ -182,7 +187,7 @@ Partial Public Class TeacherActivityTypeProxy
                                     UpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     UpdateSQL.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    UpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", item.LastSyncDateTime)
+                                    UpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{item.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
                                 Await UpdateSQL.ExecuteNonQueryAsync
@@ -207,7 +212,7 @@ Partial Public Class TeacherActivityTypeProxy
                                     InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{item.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await InsertSQL.ExecuteNonQueryAsync
@@ -215,9 +220,8 @@ Partial Public Class TeacherActivityTypeProxy
                                 ReplyContext.Success = False
                                 ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                 ReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertSQL)
-                                ' An insert failure leaves the loop instead of returning, so
-                                ' the items written before it are still committed at 178.
-                                Exit For
+                                ' Returning before the commit rolls back the rows written earlier in this batch.
+                                Return ReplyContext
                             End Try
                         End If
                     Next
@@ -226,10 +230,9 @@ Partial Public Class TeacherActivityTypeProxy
                     ReplyContext.Success = False
                     ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                     ReplyContext.ErrorContext.AdditionalInformation = $"Connection String : {ld.Connection.ConnectionString}"
+                    Return ReplyContext
 
                 End Try
-                ' Also reached after the outer Catch records an error, so whatever ran before
-                ' that exception is committed.
                 t.Commit()
             End Using
         End Using
