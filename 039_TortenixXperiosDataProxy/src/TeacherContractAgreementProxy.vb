@@ -78,7 +78,12 @@ Public Class TeacherContractAgreementProxy
                 ' that chose the table name above.
                 Dim SQL As List(Of String) = TeacherContractAgreementModel.GetCreateSQLite(UseMasterDatabase)
                 For Each itm In SQL
-                    LocalDatabase.ExecuteLocalSQL(itm, _databaseConnection.Connection)
+                    Dim createTableRecord = LocalDatabase.ExecuteLocalSQL(itm, _databaseConnection.Connection)
+                    If createTableRecord.Success = False Then
+                        _result.Success = False
+                        _result.ErrorContext = createTableRecord.ErrorContext
+                        Return _result
+                    End If
 
                 Next
                 ' False tells the caller that the table holds none of its earlier rows.
@@ -219,7 +224,7 @@ Public Class TeacherContractAgreementProxy
                                     updateStatment.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     updateStatment.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    updateStatment.Parameters.AddWithValue("@LastSyncDateTime", itm.LastSyncDateTime)
+                                    updateStatment.Parameters.AddWithValue("@LastSyncDateTime", $"{itm.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
                                 Await updateStatment.ExecuteNonQueryAsync
@@ -257,7 +262,7 @@ Public Class TeacherContractAgreementProxy
                                 _Result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 _Result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertStatment)
 
-                                Exit For
+                                Return _Result
 
                             End Try
                         End If
@@ -267,6 +272,7 @@ Public Class TeacherContractAgreementProxy
                     _Result.Success = False
                     _Result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     _Result.ErrorContext.AdditionalInformation = $"Connection String : {_databaseConnection.Connection.ConnectionString}"
+                    Return _Result
 
                 End Try
 
@@ -546,7 +552,7 @@ Public Class TeacherContractAgreementProxy
     End Function
 
     Public Async Function GetTeacherContractAgreementModelListByAcademicYearAsync(AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of TeacherContractAgreementModel))
-        Dim readerString = $"AcademicYear={AcademicYear}		"
+        Dim readerString = $"AcademicYear={AcademicYear}"
 
         Dim _ServiceResult = Await GetModelListAsync(Of TeacherContractAgreementModel)("TeacherContractAgreement/GetTeacherContractAgreementModelListByAcademicYear", readerString).ConfigureAwait(False)
 
@@ -554,7 +560,7 @@ Public Class TeacherContractAgreementProxy
     End Function
 
     Public Async Function GetTeacherContractAgreementModelListByAcademicYearTermAsync(AcademicYearTerm As Guid) As Task(Of ServerModelListReplyContext(Of TeacherContractAgreementModel))
-        Dim readerString = $"AcademicYearTerm={AcademicYearTerm}		"
+        Dim readerString = $"AcademicYearTerm={AcademicYearTerm}"
 
         Dim _ServiceResult = Await GetModelListAsync(Of TeacherContractAgreementModel)("TeacherContractAgreement/GetTeacherContractAgreementModelListByAcademicYearTerm", readerString).ConfigureAwait(False)
 
@@ -562,7 +568,7 @@ Public Class TeacherContractAgreementProxy
     End Function
 
     Public Async Function GetTeacherContractAgreementModelListByTeacherContractAsync(TeacherContract As Guid) As Task(Of ServerModelListReplyContext(Of TeacherContractAgreementModel))
-        Dim readerString = $"TeacherContract={TeacherContract}		"
+        Dim readerString = $"TeacherContract={TeacherContract}"
 
         Dim _ServiceResult = Await GetModelListAsync(Of TeacherContractAgreementModel)("TeacherContractAgreement/GetTeacherContractAgreementModelListByTeacherContract", readerString).ConfigureAwait(False)
 
