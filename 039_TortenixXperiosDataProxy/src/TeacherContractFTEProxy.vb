@@ -91,7 +91,12 @@ Public Class TeacherContractFTEProxy
                 Dim sSQL As List(Of String)
                 sSQL = TeacherContractFTEModel.GetCreateSQLite(UseMasterDatabase)
                 For Each strsql In sSQL
-                    LocalDatabase.ExecuteLocalSQL(strsql, ddbc.Connection)
+                    localErr = LocalDatabase.ExecuteLocalSQL(strsql, ddbc.Connection)
+                    If Not localErr.Success Then
+                        rtn.Success = False
+                        rtn.ErrorContext = localErr.ErrorContext
+                        Return rtn
+                    End If
                 Next
                 ' False tells the caller the table has just been created empty rather than
                 ' found valid.
@@ -213,7 +218,7 @@ Public Class TeacherContractFTEProxy
                                     sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     sqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", _Model.LastSyncDateTime)
+                                    sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{_Model.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await sqlUpdate.ExecuteNonQueryAsync
 
@@ -235,19 +240,20 @@ Public Class TeacherContractFTEProxy
                                     sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{_Model.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await sqlInsert.ExecuteNonQueryAsync
 
                             Catch ex As Exception
-                                rtn.Success = False : rtn.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString) : rtn.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(sqlInsert) : Exit For
+                                rtn.Success = False : rtn.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString) : rtn.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(sqlInsert) : Return rtn
                             End Try
                         End If
                     Next
 
                 Catch ex As Exception
                     rtn.Success = False : rtn.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString) : rtn.ErrorContext.AdditionalInformation = "Connection String : " & ddbc.Connection.ConnectionString
+                    Return rtn
                 End Try
                 dTran.Commit()
             End Using
@@ -434,7 +440,7 @@ Public Class TeacherContractFTEProxy
     End Function
 
     Public Async Function GetTeacherContractFTEModelListByTeacherContractAsync(TeacherContract As Guid) As Task(Of ServerModelListReplyContext(Of TeacherContractFTEModel))
-        Dim queryString As String = String.Format("TeacherContract={0}" & vbTab & vbTab, TeacherContract)
+        Dim queryString As String = String.Format("TeacherContract={0}", TeacherContract)
 
         Return Await GetModelListAsync(Of TeacherContractFTEModel)("TeacherContractFTE/GetTeacherContractFTEModelListByTeacherContract", queryString).ConfigureAwait(False)
     End Function
