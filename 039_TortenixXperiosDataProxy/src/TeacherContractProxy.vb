@@ -53,7 +53,12 @@ Public Class TeacherContractProxy
         End If
         Dim CreateSQL As List(Of String) = TeacherContractModel.GetCreateSQLite(UseMasterDatabase)
         For Each s As String In CreateSQL
-          LocalDatabase.ExecuteLocalSQL(s, connection.Connection)
+          Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(s, connection.Connection)
+          If Not CreateReply.Success Then
+            Reply.Success = False
+            Reply.ErrorContext = CreateReply.ErrorContext
+            Return Reply
+          End If
         Next
         ' False tells the caller that the table was (re)created empty and must be filled by a
         ' sync. True means the existing table was kept.
@@ -190,7 +195,7 @@ Public Class TeacherContractProxy
                         UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                       else
                         UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                        UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                        UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                       End If
                       Await UpdateCommand.ExecuteNonQueryAsync()
                     Catch ex as Exception
@@ -211,7 +216,7 @@ Public Class TeacherContractProxy
                         InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                       else
-                        InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                        InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                         InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                       End If
                       Await InsertCommand.ExecuteNonQueryAsync()
@@ -219,9 +224,8 @@ Public Class TeacherContractProxy
                       Reply.Success = False
                       Reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                       Reply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand (InsertCommand)
-                      ' An insert failure leaves the loop, but the Commit below still runs, so
-                      ' rows written before the failing model are kept.
-                      Exit For
+                      ' Returning before the commit rolls back the rows written earlier in this batch.
+                      Return Reply
                     End Try
 								  End If
                 Next
@@ -229,6 +233,7 @@ Public Class TeacherContractProxy
               Reply.Success = False
               Reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 	            Reply.ErrorContext.AdditionalInformation = $"Connection String : {Connection.Connection.ConnectionString}"
+              Return Reply
             End Try
             transaction.Commit()
           End Using
@@ -419,12 +424,12 @@ Public Class TeacherContractProxy
 	End Function
 
 	Public Async Function GetTeacherContractModelListByTeacherIDAsync(TeacherID as Guid, TeacherContractDependantsMask as Int32) as Task(of ServerModelListReplyContext(Of TeacherContractModel))
-        Dim QueryString As String = $"TeacherID={TeacherID}&TeacherContractDependantsMask={TeacherContractDependantsMask}		"
+        Dim QueryString As String = $"TeacherID={TeacherID}&TeacherContractDependantsMask={TeacherContractDependantsMask}"
 		Return Await GetModelListAsync(Of TeacherContractModel)("TeacherContract/GetTeacherContractModelListByTeacherID", QueryString).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetTeacherContractModelListByTeachingContractAsync(TeachingContract as Guid, TeacherContractDependantsMask as Int32) as Task(of ServerModelListReplyContext(Of TeacherContractModel))
-        Dim QueryString As String = $"TeachingContract={TeachingContract}&TeacherContractDependantsMask={TeacherContractDependantsMask}		"
+        Dim QueryString As String = $"TeachingContract={TeachingContract}&TeacherContractDependantsMask={TeacherContractDependantsMask}"
 		Return Await GetModelListAsync(Of TeacherContractModel)("TeacherContract/GetTeacherContractModelListByTeachingContract", QueryString).ConfigureAwait(False)
 	End Function
 
