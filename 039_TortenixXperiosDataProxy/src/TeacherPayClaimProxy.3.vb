@@ -54,7 +54,7 @@ Partial Public Class TeacherPayClaimProxy
     Public Async Function UpdateTeacherPayClaimToSyncAsync(RecordInSync As Boolean, TeacherPayClaimModel As TeacherPayClaimModel) As Task(Of ServerReplyContext)
 
         ' A single record is wrapped in a one-item list so it takes the same path as a batch.
-        Return Await UpdateTeacherPayClaimListToSyncAsync(RecordInSync, New List(Of TeacherPayClaimModel) From {TeacherPayClaimModel})
+        Return Await UpdateTeacherPayClaimListToSyncAsync(RecordInSync, New List(Of TeacherPayClaimModel) From {TeacherPayClaimModel}).ConfigureAwait(False)
 
     End Function
 End Class
