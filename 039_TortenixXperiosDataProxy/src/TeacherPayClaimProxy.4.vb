@@ -107,7 +107,7 @@ Partial Public Class TeacherPayClaimProxy
 									DBUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}") ''eg. yyyy-MM-dd HH:mm:ss format 
 			                    Else
 									DBUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}") ''eg. yyyy-MM-dd HH:mm:ss format 
-			                        DBUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", TeacherPayClaimModel.LastSyncDateTime)
+			                        DBUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{TeacherPayClaimModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
 			                    End If
 			                    
 								Await DBUpdateCommand.ExecuteNonQueryAsync
@@ -150,7 +150,7 @@ Partial Public Class TeacherPayClaimProxy
 									DBInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 									DBInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}") ''eg. yyyy-MM-dd HH:mm:ss format 
 			                    Else
-									DBInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+									DBInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
 			                        DBInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{TeacherPayClaimModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}") ''eg. yyyy-MM-dd HH:mm:ss format 
 			                    End If
 			                    
@@ -159,7 +159,7 @@ Partial Public Class TeacherPayClaimProxy
 					            Response.Success = False
 					            Response.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
 								Response.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(DBInsertCommand)
-								Exit For
+								Return Response
 							End Try
 						
 		                End If
@@ -170,10 +170,11 @@ Partial Public Class TeacherPayClaimProxy
 		            Response.Success = False
 		            Response.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
 					Response.ErrorContext.AdditionalInformation = "Connection String : " + DBConnection.Connection.ConnectionString
+		            Return Response
 		        End Try
 
-	            ' Reached when the loop ends or an insert leaves it with Exit For. A failed select
-	            ' or update has already returned, so it never gets here.
+	            ' Reached when the loop ends. A failed select, update or insert, or the outer
+	            ' Catch, has already returned, so it never gets here.
 	            DBTransanction.Commit
 		                
 			End Using
