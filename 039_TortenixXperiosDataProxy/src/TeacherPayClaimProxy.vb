@@ -76,7 +76,12 @@ Partial Public Class TeacherPayClaimProxy
 
                 Dim Ocreates As List(Of String) = TeacherPayClaimModel.GetCreateSQLite(UseMasterDatabase)
                 For Each oCreate In Ocreates
-                    LocalDatabase.ExecuteLocalSQL(oCreate, DSQLConn.Connection)
+                    Dim OCreateResult = LocalDatabase.ExecuteLocalSQL(oCreate, DSQLConn.Connection)
+                    If Not OCreateResult.Success Then
+                        toReturn.Success = False
+                        toReturn.ErrorContext = OCreateResult.ErrorContext
+                        Return toReturn
+                    End If
                 Next
                 ' False tells the caller the table was just created and is empty. True means
                 ' the existing table already matched the target version.
@@ -163,7 +168,7 @@ Partial Public Class TeacherPayClaimProxy
 
     Public Async Function GetTeacherPayClaimModelListByActivityPlanYearAsync(ActivityPlanYear As Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.TeacherPayClaimModel))
         'setup
-        Dim queryString As String = String.Format("ActivityPlanYear={0}		", ActivityPlanYear)
+        Dim queryString As String = String.Format("ActivityPlanYear={0}", ActivityPlanYear)
 
         Dim result = Await Me.GetModelListAsync(Of Models.TeacherPayClaimModel)("TeacherPayClaim/GetTeacherPayClaimModelListByActivityPlanYear", queryString).ConfigureAwait(False)
 
@@ -172,7 +177,7 @@ Partial Public Class TeacherPayClaimProxy
 
     Public Async Function GetTeacherPayClaimModelListByDiaryIDAsync(DiaryID As Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.TeacherPayClaimModel))
         'setup
-        Dim queryString As String = String.Format("DiaryID={0}		", DiaryID)
+        Dim queryString As String = String.Format("DiaryID={0}", DiaryID)
 
         Dim result = Await Me.GetModelListAsync(Of Models.TeacherPayClaimModel)("TeacherPayClaim/GetTeacherPayClaimModelListByDiaryID", queryString).ConfigureAwait(False)
 
