@@ -84,7 +84,12 @@ Public Class TeacherPayScaleProxy
         ' just dropped.
         Dim sSQLs As List(Of String) = TeacherPayScaleModel.GetCreateSQLite(UseMasterDatabase)
         For Each sSQL As String In sSQLs
-          LocalDatabase.ExecuteLocalSQL(sSQL, clsDB.Connection)
+          Dim rcCreateTable As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sSQL, clsDB.Connection)
+          If rcCreateTable.Success = False Then
+            rc.Success = rcCreateTable.Success
+            rc.ErrorContext = rcCreateTable.ErrorContext
+            Return rc
+          End If
         Next
         rc.ReplyObject = False
       End If
@@ -193,7 +198,7 @@ Public Class TeacherPayScaleProxy
                   cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                   ' Keeps the model's own last-sync value, so the row still shows when it last
                   ' matched the server.
-                  cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", TeacherPayScaleModel.LastSyncDateTime)
+                  cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", TeacherPayScaleModel.LastSyncDateTime))
                 End If
                 Await cmdUpdate.ExecuteNonQueryAsync
               Catch ex As Exception
@@ -214,7 +219,7 @@ Public Class TeacherPayScaleProxy
                   cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                   cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                 Else
-                  cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                  cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                   cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", TeacherPayScaleModel.LastSyncDateTime))
                 End If
                 Await cmdInsert.ExecuteNonQueryAsync
@@ -222,7 +227,7 @@ Public Class TeacherPayScaleProxy
                 rc.Success = False
                 rc.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
                 rc.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(cmdInsert)
-                Exit For
+                Return rc
               End Try
             End If
           Next
@@ -230,6 +235,7 @@ Public Class TeacherPayScaleProxy
           rc.Success = False
           rc.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
           rc.ErrorContext.AdditionalInformation = "Connection String : " & clsDB.Connection.ConnectionString
+          Return rc
         End Try
         sqlTransaction.Commit()
       End Using
@@ -419,12 +425,12 @@ Public Class TeacherPayScaleProxy
   End Function
 
   Public Async Function GetTeacherPayScaleModelListByPayScaleAsync(PayScale As Guid) As Task(Of ServerModelListReplyContext(Of TeacherPayScaleModel))
-    Dim Data As String = String.Format("PayScale={0}" & Chr(9) & Chr(9) & "", PayScale)
+    Dim Data As String = String.Format("PayScale={0}", PayScale)
     Return Await GetModelListAsync(Of TeacherPayScaleModel)("TeacherPayScale/GetTeacherPayScaleModelListByPayScale", Data).ConfigureAwait(False)
   End Function
 
   Public Async Function GetTeacherPayScaleModelListByTeacherContractAsync(TeacherContract As Guid) As Task(Of ServerModelListReplyContext(Of TeacherPayScaleModel))
-    Dim Data As String = String.Format("TeacherContract={0}" & Chr(9) & Chr(9) & "", TeacherContract)
+    Dim Data As String = String.Format("TeacherContract={0}", TeacherContract)
     Return Await GetModelListAsync(Of TeacherPayScaleModel)("TeacherPayScale/GetTeacherPayScaleModelListByTeacherContract", Data).ConfigureAwait(False)
   End Function
 
