@@ -32,25 +32,25 @@ Partial Public Class TeacherProxy
     ''' The filtered lists take no Offset or Take, so each call asks for the whole filtered set.
     ''' </summary>
     Public Async Function GetTeacherModelListByLineManagerAsync(ByVal LineManager As System.Guid, ByVal TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
-        Dim param As String = $"LineManager={LineManager}&TeacherDependantsMask={TeacherDependantsMask}		"
+        Dim param As String = $"LineManager={LineManager}&TeacherDependantsMask={TeacherDependantsMask}"
         Dim retVal As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)($"Teacher/GetTeacherModelListByLineManager", param).ConfigureAwait(False)
         Return retVal
     End Function
 
     Public Async Function GetTeacherModelListByAreaAsync(ByVal Area As System.Guid, ByVal TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
-        Dim param As String = $"Area={Area}&TeacherDependantsMask={TeacherDependantsMask}		"
+        Dim param As String = $"Area={Area}&TeacherDependantsMask={TeacherDependantsMask}"
         Dim retVal As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)($"Teacher/GetTeacherModelListByArea", param).ConfigureAwait(False)
         Return retVal
     End Function
 
     Public Async Function GetTeacherModelListByTeacherIDAsync(ByVal TeacherID As System.Guid, ByVal TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
-        Dim param As String = $"TeacherID={TeacherID}&TeacherDependantsMask={TeacherDependantsMask}		"
+        Dim param As String = $"TeacherID={TeacherID}&TeacherDependantsMask={TeacherDependantsMask}"
         Dim retVal As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)($"Teacher/GetTeacherModelListByTeacherID", param).ConfigureAwait(False)
         Return retVal
     End Function
 
     Public Async Function GetTeacherModelListByFacultyAsync(ByVal Faculty As System.Guid, ByVal TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
-        Dim param As String = $"Faculty={Faculty}&TeacherDependantsMask={TeacherDependantsMask}		"
+        Dim param As String = $"Faculty={Faculty}&TeacherDependantsMask={TeacherDependantsMask}"
         Dim retVal As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)($"Teacher/GetTeacherModelListByFaculty", param).ConfigureAwait(False)
         Return retVal
     End Function
