@@ -15,24 +15,24 @@ Partial Public Class TeacherProxy
     End Function
 
     Public Async Function GetTeacherModelListByTownAsync(Town As String, TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
-        Dim data As String = $"Town={Town}&TeacherDependantsMask={TeacherDependantsMask}"
+        Dim data As String = $"Town={Uri.EscapeDataString(If(Town, String.Empty))}&TeacherDependantsMask={TeacherDependantsMask}"
         Return Await Me.GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByTown", data).ConfigureAwait(False)
     End Function
 
     Public Async Function GetTeacherModelListByEmailAsync(Email As String, TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
-        Dim data As String = $"Email={Email}&TeacherDependantsMask={TeacherDependantsMask}"
+        Dim data As String = $"Email={Uri.EscapeDataString(If(Email, String.Empty))}&TeacherDependantsMask={TeacherDependantsMask}"
         Return Await Me.GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByEmail", data).ConfigureAwait(False)
     End Function
 
     Public Async Function GetTeacherModelListByWorkEmailAsync(WorkEmail As String, TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
-        Dim data As String = $"WorkEmail={WorkEmail}&TeacherDependantsMask={TeacherDependantsMask}"
+        Dim data As String = $"WorkEmail={Uri.EscapeDataString(If(WorkEmail, String.Empty))}&TeacherDependantsMask={TeacherDependantsMask}"
         Return Await Me.GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByWorkEmail", data).ConfigureAwait(False)
     End Function
 
     Public Async Function GetTeacherModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmailAsync(Individual As Boolean, ContactName As String, FirstName As String, LastName As String, Email As String, FinanceEmail As String, TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
         ' A Boolean interpolates as "True" or "False", so Individual reaches the server in that
         ' text form.
-        Dim data As String = $"Individual={Individual}&ContactName={ContactName}&FirstName={FirstName}&LastName={LastName}&Email={Email}&FinanceEmail={FinanceEmail}&TeacherDependantsMask={TeacherDependantsMask}"
+        Dim data As String = $"Individual={Individual}&ContactName={Uri.EscapeDataString(If(ContactName, String.Empty))}&FirstName={Uri.EscapeDataString(If(FirstName, String.Empty))}&LastName={Uri.EscapeDataString(If(LastName, String.Empty))}&Email={Uri.EscapeDataString(If(Email, String.Empty))}&FinanceEmail={Uri.EscapeDataString(If(FinanceEmail, String.Empty))}&TeacherDependantsMask={TeacherDependantsMask}"
         Return Await Me.GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmail", data).ConfigureAwait(False)
     End Function
 
