@@ -31,7 +31,7 @@ Partial Public Class TeacherProxy
     End Function
 
     Public Async Function UpdateTeacherToSyncAsync(RecordInSync As Boolean, TeacherModel As TeacherModel) As Task(Of ServerReplyContext)
-        Return (Await UpdateTeacherListToSyncAsync(RecordInSync, New List(Of TeacherModel) From {TeacherModel}))
+        Return (Await UpdateTeacherListToSyncAsync(RecordInSync, New List(Of TeacherModel) From {TeacherModel}).ConfigureAwait(False))
     End Function
 
 End Class
