@@ -153,7 +153,7 @@ Partial Public Class TeacherProxy
                                     ' LastSyncDateTime keeps the model's own value, which leaves
                                     ' the row modified after its last sync.
                                     sqliteUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    sqliteUpdate.Parameters.AddWithValue("@LastSyncDateTime", TeacherModel.LastSyncDateTime)
+                                    sqliteUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{TeacherModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
                                 Await sqliteUpdate.ExecuteNonQueryAsync
@@ -217,7 +217,7 @@ Partial Public Class TeacherProxy
                                     SQLiteInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     SQLiteInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    SQLiteInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    SQLiteInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     SQLiteInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{TeacherModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
@@ -227,7 +227,7 @@ Partial Public Class TeacherProxy
                                 sr.Success = False
                                 sr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 sr.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLiteInsert)
-                                Exit For
+                                Return sr
                             End Try
 
                         End If
@@ -241,6 +241,7 @@ Partial Public Class TeacherProxy
                     sr.Success = False
                     sr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     sr.ErrorContext.AdditionalInformation = $"Connection String : {cn.Connection.ConnectionString}"
+                    Return sr
                 End Try
 
                 ' With an empty list, the loop body never runs, nothing is written and the commit
