@@ -129,7 +129,12 @@ Partial Public Class TeacherProxy
 				End If
 				Dim createSQL = TeacherModel.GetCreateSQLite(UseMasterDatabase)
 				For Each sql In createSQL
-					LocalDatabase.ExecuteLocalSQL(sql, dc.Connection)
+					Dim createReply = LocalDatabase.ExecuteLocalSQL(sql, dc.Connection)
+					If Not createReply.Success Then
+						reply.Success = False
+						reply.ErrorContext = createReply.ErrorContext
+						Return reply
+					End If
 				Next
 				' A False result with Success still True tells the caller the table is new and
 				' has none of the earlier rows.
