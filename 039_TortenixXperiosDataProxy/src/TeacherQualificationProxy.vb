@@ -39,7 +39,7 @@ Public Class TeacherQualificationProxy
     End Function
 
     Public Async Function GetTeacherQualificationModelListByTeacherIDAsync(TeacherID As Guid) As Task(Of ServerModelListReplyContext(Of TeacherQualificationModel))
-        Dim RequestContent As String = $"TeacherID={TeacherID}		"
+        Dim RequestContent As String = $"TeacherID={TeacherID}"
         Return Await GetModelListAsync(Of TeacherQualificationModel)("TeacherQualification/GetTeacherQualificationModelListByTeacherID", RequestContent).ConfigureAwait(False)
     End Function
 
