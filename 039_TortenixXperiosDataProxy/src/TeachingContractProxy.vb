@@ -76,7 +76,12 @@ Public Class TeachingContractProxy
                 ' same connection.
                 Dim CommandList As List(Of String) = TeachingContractModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sql In CommandList
-                    LocalDatabase.ExecuteLocalSQL(sql, ld.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, ld.Connection)
+                    If Not createReply.Success Then
+                        sc.Success = False
+                        sc.ErrorContext = createReply.ErrorContext
+                        Return sc
+                    End If
                 Next
                 ' False tells the caller the table was just created or rebuilt and is empty. The
                 ' default True means an existing table already matched the current version.
@@ -187,7 +192,7 @@ Public Class TeachingContractProxy
                                     UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", multm.LastSyncDateTime)
+                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{multm.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
                                 Await UpdateCommand.ExecuteNonQueryAsync
@@ -216,7 +221,7 @@ Public Class TeachingContractProxy
                                     InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{multm.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await InsertCommand.ExecuteNonQueryAsync
@@ -224,7 +229,7 @@ Public Class TeachingContractProxy
                                 sc.Success = False
                                 sc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 sc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCommand)
-                                Exit For
+                                Return sc
                             End Try
 
                         End If
@@ -235,6 +240,7 @@ Public Class TeachingContractProxy
                     sc.Success = False
                     sc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     sc.ErrorContext.AdditionalInformation = "Connection String : " + ld.Connection.ConnectionString
+                    Return sc
                 End Try
                 TransactionCommand.Commit()
             End Using
