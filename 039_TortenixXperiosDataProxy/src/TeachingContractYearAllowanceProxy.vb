@@ -60,19 +60,19 @@ Partial Public Class TeachingContractYearAllowanceProxy
 
 
     Public Async Function GetTeachingContractYearAllowanceModelListByAllowanceAsync(Allowance As Guid) As Task(Of ServerModelListReplyContext(Of TeachingContractYearAllowanceModel))
-        Dim QueryString = $"Allowance={Allowance}		"
+        Dim QueryString = $"Allowance={Allowance}"
         Return Await GetModelListAsync(Of TeachingContractYearAllowanceModel)("TeachingContractYearAllowance/GetTeachingContractYearAllowanceModelListByAllowance", QueryString).ConfigureAwait(False)
     End Function
 
 
     Public Async Function GetTeachingContractYearAllowanceModelListByTeachingContractAsync(TeachingContract As Guid) As Task(Of ServerModelListReplyContext(Of TeachingContractYearAllowanceModel))
-        Dim QueryString = $"TeachingContract={TeachingContract}		"
+        Dim QueryString = $"TeachingContract={TeachingContract}"
         Return Await GetModelListAsync(Of TeachingContractYearAllowanceModel)("TeachingContractYearAllowance/GetTeachingContractYearAllowanceModelListByTeachingContract", QueryString).ConfigureAwait(False)
     End Function
 
 
     Public Async Function GetTeachingContractYearAllowanceModelListByAcademicYearAsync(AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of TeachingContractYearAllowanceModel))
-        Dim QueryString = $"AcademicYear={AcademicYear}		"
+        Dim QueryString = $"AcademicYear={AcademicYear}"
         Return Await GetModelListAsync(Of TeachingContractYearAllowanceModel)("TeachingContractYearAllowance/GetTeachingContractYearAllowanceModelListByAcademicYear", QueryString).ConfigureAwait(False)
     End Function
 
