@@ -49,14 +49,14 @@ Public Class TeachingContractYearProxy
     ''' <summary>Gets the list of TeachingContractYearModel for a School for a given Academic Year from the current Database Source.</summary>
     Public Async Function GetTeachingContractYearModelListByAcademicYearAsync(AcademicYear As Guid) As _
         Task(Of ServerModelListReplyContext(Of TeachingContractYearModel))
-        Dim Args As String = String.Format("AcademicYear={0}		", AcademicYear )
+        Dim Args As String = String.Format("AcademicYear={0}", AcademicYear )
         Return Await GetModelListAsync(Of TeachingContractYearModel)("TeachingContractYear/GetTeachingContractYearModelListByAcademicYear", Args).ConfigureAwait(False)
     End Function
 
     ''' <summary>Gets the list of TeachingContractYearModel for a School for a given Teaching Contract from the current Database Source.</summary>
     Public Async Function GetTeachingContractYearModelListByTeachingContractAsync(TeachingContract As Guid) As _
         Task(Of ServerModelListReplyContext(Of TeachingContractYearModel))
-        Dim Args As String = String.Format("TeachingContract={0}		", TeachingContract )
+        Dim Args As String = String.Format("TeachingContract={0}", TeachingContract )
         Return Await GetModelListAsync(Of TeachingContractYearModel)("TeachingContractYear/GetTeachingContractYearModelListByTeachingContract", Args).ConfigureAwait(False)
     End Function
 
