@@ -65,7 +65,12 @@ Partial Public Class TeachingGroupProxy : Inherits TortenixBaseProxy
                         Dim SQLList As List(Of String) = TeachingGroupModel.GetCreateSQLite(UseMasterDatabase)
 
                         For Each sql As String In SQLList
-                            LocalDatabase.ExecuteLocalSQL(sql, SearchConn.Connection)
+                            Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, SearchConn.Connection)
+                            If CreateReply.Success = False Then
+                                reply.Success = False
+                                reply.ErrorContext = CreateReply.ErrorContext
+                                Return reply
+                            End If
                         Next
 
                         'Set Empty DB - We have created it from scratch
@@ -175,7 +180,7 @@ Partial Public Class TeachingGroupProxy : Inherits TortenixBaseProxy
                                     ReadSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     ReadSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    ReadSQL.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+                                    ReadSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
                                 End If
 
                                 Await ReadSQL.ExecuteNonQueryAsync()
@@ -200,7 +205,7 @@ Partial Public Class TeachingGroupProxy : Inherits TortenixBaseProxy
                                     ins.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     ins.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    ins.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    ins.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     ins.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
                                 End If
 
@@ -209,7 +214,7 @@ Partial Public Class TeachingGroupProxy : Inherits TortenixBaseProxy
                                 reply.Success = False
                                 reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
                                 reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(ins)
-                                Exit For
+                                Return reply
                             End Try
 
                         End If
@@ -220,10 +225,10 @@ Partial Public Class TeachingGroupProxy : Inherits TortenixBaseProxy
                     reply.Success = False
                     reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
                     reply.ErrorContext.AdditionalInformation = "Connection String : " & conn.Connection.ConnectionString
+                    Return reply
                 End Try
 
-                ' Commit runs even after the outer Catch or the insert Exit For, so rows written
-                ' earlier in the batch are kept. The select and update failures Return before this
+                ' The select, update and insert failures and the outer Catch Return before this
                 ' line, and disposing the uncommitted transaction discards the whole batch.
                 tSQL.Commit()
 
