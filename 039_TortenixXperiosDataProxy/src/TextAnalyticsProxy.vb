@@ -10,7 +10,7 @@ Public Class TextAnalyticsProxy
         Try
             Dim PostBody As String
             ' The text goes in the form body as the Text field; the score comes back as a Double.
-            PostBody = String.Format("Text={0}", Text)
+            PostBody = String.Format("Text={0}", Uri.EscapeDataString(If(Text, String.Empty)))
             ' Call to the server
             Dim lvReplyContext = Await GetObjectAsync(Of Double)("TextAnalytics/GetTextSentiment", PostBody).ConfigureAwait(False)
             Return lvReplyContext
