@@ -164,7 +164,7 @@ Public Class TableColumnEnumValuesProxy
 									_udtTsk.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 								Else
 									_udtTsk.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-									_udtTsk.Parameters.AddWithValue("@LastSyncDateTime", TableColumnEnumValuesModel.LastSyncDateTime)
+									_udtTsk.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", TableColumnEnumValuesModel.LastSyncDateTime))
 								End If
 
 								Await _udtTsk.ExecuteNonQueryAsync()
@@ -187,7 +187,7 @@ Public Class TableColumnEnumValuesProxy
 									_instTsk.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 									_instTsk.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 								Else
-									_instTsk.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+									_instTsk.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
 									_instTsk.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", TableColumnEnumValuesModel.LastSyncDateTime))
 								End If
 
@@ -196,7 +196,7 @@ Public Class TableColumnEnumValuesProxy
 								_rc.Success = False
 								_rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 								_rc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(_instTsk)
-								Exit For
+								Return _rc
 							End Try
 						End If
 					Next
@@ -204,6 +204,7 @@ Public Class TableColumnEnumValuesProxy
 					_rc.Success = False
 					_rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 					_rc.ErrorContext.AdditionalInformation = "Connection String : " & _lcDB.Connection.ConnectionString
+					Return _rc
 				End Try
 				dbtrx.Commit()
 			End Using
