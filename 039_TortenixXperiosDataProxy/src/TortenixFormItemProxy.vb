@@ -68,7 +68,12 @@ Partial Public Class TortenixFormItemProxy
                 End If
                 Dim CreateSQL As List(Of String) = TortenixFormItemModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sql In CreateSQL
-                    LocalDatabase.ExecuteLocalSQL(sql, DBConn.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, DBConn.Connection)
+                    If Not CreateReply.Success Then
+                        RVal.Success = False
+                        RVal.ErrorContext = CreateReply.ErrorContext
+                        Return RVal
+                    End If
                 Next
                 RVal.ReplyObject = False
             End If
@@ -117,10 +122,9 @@ Partial Public Class TortenixFormItemProxy
 
     ''' <summary>
     ''' Upserts each model by its TortenixFormItem key inside one transaction. Each key is looked up
-    ''' first, then the row is updated if found or inserted with RecordDeleted = 0. A check or
-    ''' update failure returns before Commit, so the transaction is rolled back when it is disposed.
-    ''' An insert failure only leaves the loop and then reaches Commit, so items written before it
-    ''' are kept.
+    ''' first, then the row is updated if found or inserted with RecordDeleted = 0. A check,
+    ''' update or insert failure returns before Commit, so the transaction is rolled back when it
+    ''' is disposed.
     ''' </summary>
     Public Async Function UpdateTortenixFormItemListToSyncAsync(RecordInSync As Boolean, TortenixFormItemModels As List(Of TortenixFormItemModel)) As Task(Of ServerReplyContext)
         Dim RVal As New ServerReplyContext
@@ -189,7 +193,7 @@ Partial Public Class TortenixFormItemProxy
                                     UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     UpdateCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", TortenixFormItemModel.LastSyncDateTime)
+                                    UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", TortenixFormItemModel.LastSyncDateTime))
                                 End If
                                 Await UpdateCMD.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -218,7 +222,7 @@ Partial Public Class TortenixFormItemProxy
                                     AddCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     AddCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    AddCMD.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    AddCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     AddCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", TortenixFormItemModel.LastSyncDateTime))
                                 End If
                                 Await AddCMD.ExecuteNonQueryAsync
@@ -226,7 +230,7 @@ Partial Public Class TortenixFormItemProxy
                                 RVal.Success = False
                                 RVal.ErrorContext = GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                 RVal.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(AddCMD)
-                                Exit For
+                                Return RVal
                             End Try
                         End If
                     Next
@@ -234,6 +238,7 @@ Partial Public Class TortenixFormItemProxy
                     RVal.Success = False
                     RVal.ErrorContext = GetErrorContext(E, MethodBase.GetCurrentMethod.ToString)
                     RVal.ErrorContext.AdditionalInformation = "Connection String : " & DBConn.Connection.ConnectionString
+                    Return RVal
                 End Try
                 trns.Commit()
             End Using
@@ -427,7 +432,7 @@ Partial Public Class TortenixFormItemProxy
 
     Public Async Function GetTortenixFormItemModelListByTortenixFormAsync(TortenixForm As Guid) As Task(Of ServerModelListReplyContext(Of TortenixFormItemModel))
         Dim URL As String
-        URL = $"TortenixForm={TortenixForm}" & vbTab & vbTab
+        URL = $"TortenixForm={TortenixForm}"
         Dim RetVal = Await GetModelListAsync(Of TortenixFormItemModel)("TortenixFormItem/GetTortenixFormItemModelListByTortenixForm", URL).ConfigureAwait(False)
         Return RetVal
     End Function
