@@ -63,7 +63,12 @@ Partial Public Class TortenixFormProxy
                 'Now create the new table
                 Dim creatSQLs = TortenixFormModel.GetCreateSQLite(UseMasterDatabase)
                 For Each creatSQL In creatSQLs
-                    LocalDatabase.ExecuteLocalSQL(creatSQL, conn.Connection)
+                    Dim createTableSvrRep = LocalDatabase.ExecuteLocalSQL(creatSQL, conn.Connection)
+                    If Not createTableSvrRep.Success Then
+                        SvrRep.Success = False
+                        SvrRep.ErrorContext = createTableSvrRep.ErrorContext
+                        Return SvrRep
+                    End If
                 Next
                 ' False tells the caller the table was just created and holds no rows. True
                 ' means the existing table was kept.
@@ -156,7 +161,7 @@ Partial Public Class TortenixFormProxy
                                     SqlCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     SqlCmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    SqlCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", tortenixFormModel.LastSyncDateTime)
+                                    SqlCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{tortenixFormModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await SqlCmdUpdate.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -178,7 +183,7 @@ Partial Public Class TortenixFormProxy
                                     sqlCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     sqlCmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    sqlCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    sqlCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     sqlCmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{tortenixFormModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await sqlCmdInsert.ExecuteNonQueryAsync()
@@ -186,7 +191,7 @@ Partial Public Class TortenixFormProxy
                                 SvrRep.Success = False
                                 SvrRep.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                 SvrRep.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlCmdInsert)
-                                Exit For
+                                Return SvrRep
                             End Try
                         End If
                     Next
@@ -194,10 +199,9 @@ Partial Public Class TortenixFormProxy
                     SvrRep.Success = False
                     SvrRep.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                     SvrRep.ErrorContext.AdditionalInformation = "Connection String : " & conn.Connection.ConnectionString
+                    Return SvrRep
                 End Try
-                ' The commit runs even after a failed insert (which leaves the loop through
-                ' Exit For) or after the outer catch. Rows written before the failure stay
-                ' saved while Success is False. Lookup and update failures return before this
+                ' Lookup, update and insert failures and the outer catch return before this
                 ' line, so disposing the transaction uncommitted discards every row from this
                 ' call.
                 transaction.Commit()
