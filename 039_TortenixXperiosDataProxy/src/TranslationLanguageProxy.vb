@@ -24,7 +24,7 @@ Partial Public Class TranslationLanguageProxy
     End Sub
 
     Public Async Function SelectByTranslationDscAsync(LanguageCode As String, TranslationLanguageDsc As String) As Task(Of ServerModelListReplyContext(Of TranslationLanguage_SelectByTranslationDscModel))
-        Dim url As String = String.Format("LanguageCode={0}&TranslationLanguageDsc={1}", LanguageCode, TranslationLanguageDsc)
+        Dim url As String = String.Format("LanguageCode={0}&TranslationLanguageDsc={1}", Uri.EscapeDataString(If(LanguageCode, String.Empty)), Uri.EscapeDataString(If(TranslationLanguageDsc, String.Empty)))
         Dim reply As ServerModelListReplyContext(Of TranslationLanguage_SelectByTranslationDscModel) = Await GetModelListAsync(Of TranslationLanguage_SelectByTranslationDscModel)("TranslationLanguage/SelectByTranslationDsc", url).ConfigureAwait(False)
         Return reply
     End Function
@@ -44,7 +44,7 @@ Partial Public Class TranslationLanguageProxy
     End Function
 
     Public Async Function GetTranslationLanguageModelListByTranslationAsync(ByVal Translation As Guid) As Task(Of ServerModelListReplyContext(Of TranslationLanguageModel))
-        Dim url As String = String.Format("Translation={0}" & vbTab & vbTab, Translation)
+        Dim url As String = String.Format("Translation={0}", Translation)
         Dim reply As ServerModelListReplyContext(Of TranslationLanguageModel) = Await GetModelListAsync(Of TranslationLanguageModel)("TranslationLanguage/GetTranslationLanguageModelListByTranslation", url).ConfigureAwait(False)
         Return reply
     End Function
