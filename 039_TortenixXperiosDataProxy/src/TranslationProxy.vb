@@ -77,7 +77,12 @@ Public Class TranslationProxy
                 Dim createSql As List(Of String) = TranslationModel.GetCreateSQLite(UseMasterDatabase)
 
                 For Each sql As String In createSql
-                    LocalDatabase.ExecuteLocalSQL(sql, conn.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, conn.Connection)
+                    If Not createReply.Success Then
+                        lresult.Success = False
+                        lresult.ErrorContext = createReply.ErrorContext
+                        Return lresult
+                    End If
                 Next
                 ' False tells the caller the table was just rebuilt empty and needs a full
                 ' resync. True means it was already current.
@@ -105,10 +110,10 @@ Public Class TranslationProxy
     End Function
 
     ''' <summary>
-    ''' LanguageCode is placed into the query as is.
+    ''' LanguageCode is URL-encoded into the query.
     ''' </summary>
     Public Async Function SelectByLanguageCodeAsync(LanguageCode As String) As Task(Of ServerModelListReplyContext(Of Translation_SelectByLanguageCodeModel))
-        Dim lpredicate As String = String.Format("LanguageCode={0}", LanguageCode)
+        Dim lpredicate As String = String.Format("LanguageCode={0}", Uri.EscapeDataString(If(LanguageCode, String.Empty)))
         Return Await GetModelListAsync(Of Translation_SelectByLanguageCodeModel)("Translation/SelectByLanguageCode", lpredicate).ConfigureAwait(False)
     End Function
 #End Region
@@ -130,8 +135,8 @@ Public Class TranslationProxy
         Return Await UpdateTranslationListToSyncAsync(RecordInSync, lmodellist)
     End Function
     ''' <summary>
-    ''' Saves server records into the local table. A failing select or update stops and returns
-    ''' at once. A failing insert stops the loop but still commits.
+    ''' Saves server records into the local table. A failing select, update or insert stops and
+    ''' returns at once, without committing.
     ''' </summary>
     Public Overloads Async Function UpdateTranslationListToSyncAsync(RecordInSync As Boolean, TranslationModels As List(Of TranslationModel)) As Task(Of ServerReplyContext)
         Dim lresult As New ServerReplyContext
@@ -141,9 +146,7 @@ Public Class TranslationProxy
         End If
         Using conn As New DatabaseConnection
             ' Select, update and insert all share this transaction. An early Return leaves it
-            ' uncommitted, so disposing it rolls back every row written so far. Exit For and
-            ' the outer Catch still reach the Commit below, which keeps the rows written
-            ' before the failure.
+            ' uncommitted, so disposing it rolls back every row written so far.
             Using tn As SqliteTransaction = conn.Connection.BeginTransaction(True)
                 Dim selectcomm As New SqliteCommand("Select [Translation] from " & tablename & " where Translation = @Translation", conn.Connection, tn)
                 selectcomm.CommandType = CommandType.Text
@@ -196,7 +199,7 @@ Public Class TranslationProxy
                                     updatecomm.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     updatecomm.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    updatecomm.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                                    updatecomm.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
                                 Await updatecomm.ExecuteNonQueryAsync()
                             Catch lex As Exception
@@ -218,9 +221,7 @@ Public Class TranslationProxy
                                     insertcomm.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertcomm.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    ' Unlike the update path, ModifiedDateTime here is bound
-                                    ' as a Date instead of the formatted text.
-                                    insertcomm.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    insertcomm.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     insertcomm.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
                                 Await insertcomm.ExecuteNonQueryAsync()
@@ -228,7 +229,7 @@ Public Class TranslationProxy
                                 lresult.Success = False
                                 lresult.ErrorContext = ProxyHelper.GetErrorContext(lex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 lresult.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertcomm)
-                                Exit For
+                                Return lresult
                             End Try
                         End If
                     Next
@@ -238,6 +239,7 @@ Public Class TranslationProxy
                     ' Reports the connection string, since a failure outside the per-row
                     ' handlers has no single command to document.
                     lresult.ErrorContext.AdditionalInformation = "Connection String : " & conn.Connection.ConnectionString
+                    Return lresult
                 End Try
                 tn.Commit()
             End Using
@@ -419,7 +421,7 @@ Public Class TranslationProxy
 #End Region
 #Region "Api Calls"
     Public Overloads Async Function SelectUnconfirmedAsync(LanguageCode As String) As Task(Of ServerModelListReplyContext(Of Translation_SelectUnconfirmedModel))
-        Dim lpredicate As String = String.Format("LanguageCode={0}", LanguageCode)
+        Dim lpredicate As String = String.Format("LanguageCode={0}", Uri.EscapeDataString(If(LanguageCode, String.Empty)))
         Return Await GetModelListAsync(Of Translation_SelectUnconfirmedModel)("Translation/SelectUnconfirmed", lpredicate).ConfigureAwait(False)
     End Function
 
@@ -435,7 +437,7 @@ Public Class TranslationProxy
         Return Await GetModelAsync(Of TranslationModel)("Translation", lpredicate).ConfigureAwait(False)
     End Function
     Public Overloads Async Function GetTranslationModelListBySourceTranslationKeyAsync(Source As String, TranslationKey As String, TranslationDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TranslationModel))
-        Dim lpredicate As String = String.Format("Source={0}&TranslationKey={1}&TranslationDependantsMask={2}", Source, TranslationKey, TranslationDependantsMask)
+        Dim lpredicate As String = String.Format("Source={0}&TranslationKey={1}&TranslationDependantsMask={2}", Uri.EscapeDataString(If(Source, String.Empty)), Uri.EscapeDataString(If(TranslationKey, String.Empty)), TranslationDependantsMask)
         Return Await GetModelListAsync(Of TranslationModel)("Translation/GetTranslationModelListBySourceTranslationKey", lpredicate).ConfigureAwait(False)
     End Function
 
