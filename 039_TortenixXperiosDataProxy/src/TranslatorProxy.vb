@@ -8,7 +8,7 @@ Public Class TranslatorProxy
             Dim PostBody As String
             ' Only the language code is in the form body; the text to translate is passed to the
             ' call separately.
-            PostBody = String.Format("LanguageCode={0}", LanguageCode)
+            PostBody = String.Format("LanguageCode={0}", Uri.EscapeDataString(If(LanguageCode, String.Empty)))
             ' Call to the server
             Dim lvReplyContext = Await GetObjectAsync(Of String)("Translator/TranslateText", PostBody, Text).ConfigureAwait(False)
             Return lvReplyContext
