@@ -8,7 +8,7 @@ Partial Public Class TuitionApplicantProxy
 
     Public Async Function GetTuitionApplicantModelListByAdditionalInformationFormAsync(ByVal AdditionalInformationForm As System.Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicantModel))
 
-        Const a0aContext As String = "AdditionalInformationForm={0}" & vbTab & vbTab
+        Const a0aContext As String = "AdditionalInformationForm={0}"
         ' A Guid formats as 32 hex digits in 8-4-4-4-12 hyphenated groups, without braces, so it
         ' needs no escaping in the query.
         Dim a0a As String = String.Format(a0aContext, AdditionalInformationForm)
@@ -20,7 +20,7 @@ Partial Public Class TuitionApplicantProxy
 
     Public Async Function GetTuitionApplicantModelListByProspectusItemAsync(ByVal ProspectusItem As System.Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicantModel))
 
-        Const a0aContext As String = "ProspectusItem={0}" & vbTab & vbTab
+        Const a0aContext As String = "ProspectusItem={0}"
         Dim a0a As String = String.Format(a0aContext, ProspectusItem)
 
         Return Await Me.GetModelListAsync(Of TuitionApplicantModel)("TuitionApplicant/GetTuitionApplicantModelListByProspectusItem", a0a).ConfigureAwait(False)
@@ -28,8 +28,7 @@ Partial Public Class TuitionApplicantProxy
     End Function
 
     ''' <summary>
-    ''' Unlike the list queries, this builds a three-part query joined by "&amp;" with no trailing
-    ''' tabs.
+    ''' This builds a three-part query joined by "&amp;".
     ''' </summary>
     Public Async Function RediarisePupilAsync(ByVal TuitionApplicant As System.Guid, ByVal AcademicYear As System.Guid, ByVal StartDate As System.DateTime) As Task(Of ServerModelListReplyContext(Of TuitionApplicant_RediarisePupilModel))
 
@@ -49,7 +48,7 @@ Partial Public Class TuitionApplicantProxy
 
         ' Do not direct concatenate URL-Strings!
 
-        Const a0aContext As String = "PupilID={0}" & vbTab & vbTab
+        Const a0aContext As String = "PupilID={0}"
         Dim a0a As String = String.Format(a0aContext, PupilID)
 
         Return Await Me.GetModelListAsync(Of TuitionApplicantModel)("TuitionApplicant/GetTuitionApplicantModelListByPupilID", a0a).ConfigureAwait(False)
@@ -62,7 +61,7 @@ Partial Public Class TuitionApplicantProxy
         ' Do not direct concatenate URL-Strings!
 
         ' Remission
-        Const a0aContext As String = "Remission={0}" & vbTab & vbTab
+        Const a0aContext As String = "Remission={0}"
         Dim a0a As String = String.Format(a0aContext, Remission)
 
         Return Await Me.GetModelListAsync(Of TuitionApplicantModel)("TuitionApplicant/GetTuitionApplicantModelListByRemission", a0a).ConfigureAwait(False)
@@ -72,7 +71,7 @@ Partial Public Class TuitionApplicantProxy
 
     Public Async Function GetTuitionApplicantModelListByServiceTypeAsync(ByVal ServiceType As System.Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicantModel))
 
-        Const a0aContext As String = "ServiceType={0}" & vbTab & vbTab
+        Const a0aContext As String = "ServiceType={0}"
         Dim a0a As String = String.Format(a0aContext, ServiceType)
 
         Return Await Me.GetModelListAsync(Of TuitionApplicantModel)("TuitionApplicant/GetTuitionApplicantModelListByServiceType", a0a).ConfigureAwait(False)
