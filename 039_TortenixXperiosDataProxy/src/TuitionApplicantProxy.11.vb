@@ -21,22 +21,22 @@ Public Async Function GetTuitionApplicantModelListBySubjectAsync(Subject As Guid
     Dim additionalParams As String
     ' A Guid interpolates in its default "D" form, 36 lowercase hex characters with hyphens in
     ' 8-4-4-4-12 groups.
-    additionalParams = $"Subject={Subject}		"
+    additionalParams = $"Subject={Subject}"
     Return Await GetModelListAsync(Of TuitionApplicantModel)("TuitionApplicant/GetTuitionApplicantModelListBySubject", additionalParams).ConfigureAwait(False)
 End Function
 Public Async Function GetTuitionApplicantModelListBySubsidyAsync(Subsidy As Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicantModel))
     Dim additionalParams As String
-    additionalParams = $"Subsidy={Subsidy}		"
+    additionalParams = $"Subsidy={Subsidy}"
     Return Await GetModelListAsync(Of TuitionApplicantModel)("TuitionApplicant/GetTuitionApplicantModelListBySubsidy", additionalParams).ConfigureAwait(False)
 End Function
 Public Async Function GetTuitionApplicantModelListByTeacherIDAsync(TeacherID As Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicantModel))
     Dim additionalParams As String
-    additionalParams = $"TeacherID={TeacherID}		"
+    additionalParams = $"TeacherID={TeacherID}"
     Return Await GetModelListAsync(Of TuitionApplicantModel)("TuitionApplicant/GetTuitionApplicantModelListByTeacherID", additionalParams).ConfigureAwait(False)
 End Function
 Public Async Function GetTuitionApplicantModelListByProgressedFromAsync(ProgressedFrom As Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicantModel))
     Dim additionalParams As String
-    additionalParams = $"ProgressedFrom={ProgressedFrom}		"
+    additionalParams = $"ProgressedFrom={ProgressedFrom}"
     Return Await GetModelListAsync(Of TuitionApplicantModel)("TuitionApplicant/GetTuitionApplicantModelListByProgressedFrom", additionalParams).ConfigureAwait(False)
 End Function
 ''' <summary>
@@ -45,19 +45,19 @@ End Function
 ''' </summary>
 Public Async Function GetTuitionApplicantModelListByTransferedFromAsync(TransferedFrom As Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicantModel))
     Dim additionalParams As String
-    additionalParams = $"TransferedFrom={TransferedFrom}		"
+    additionalParams = $"TransferedFrom={TransferedFrom}"
     Return Await GetModelListAsync(Of TuitionApplicantModel)("TuitionApplicant/GetTuitionApplicantModelListByTransferedFrom", additionalParams).ConfigureAwait(False)
 End Function
 Public Async Function GetTuitionApplicantModelListByVATCodeAsync(VATCode As Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicantModel))
     Dim additionalParams As String
-    additionalParams = $"VATCode={VATCode}		"
+    additionalParams = $"VATCode={VATCode}"
     Return Await GetModelListAsync(Of TuitionApplicantModel)("TuitionApplicant/GetTuitionApplicantModelListByVATCode", additionalParams).ConfigureAwait(False)
 End Function
 Public Async Function GetTuitionApplicantModelListByStatusAsync(Status As String) As Task(Of ServerModelListReplyContext(Of TuitionApplicantModel))
     Dim additionalParams As String
-    ' Status is inserted as given, with no escaping. If Status is Nothing, the interpolation
-    ' yields "Status=" with an empty value.
-    additionalParams = $"Status={Status}"
+    ' Status is URL-encoded. If Status is Nothing, the query carries "Status=" with an empty
+    ' value.
+    additionalParams = $"Status={Uri.EscapeDataString(If(Status, String.Empty))}"
     Return Await GetModelListAsync(Of TuitionApplicantModel)("TuitionApplicant/GetTuitionApplicantModelListByStatus", additionalParams).ConfigureAwait(False)
 End Function
 End Class
