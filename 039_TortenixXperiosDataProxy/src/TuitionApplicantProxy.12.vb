@@ -19,7 +19,7 @@ Partial Public Class TuitionApplicantProxy
 
     Public Async Function GetTuitionApplicantModelListByPupilIDStatusAsync(PupilID As Guid?, Status As String) As Task(Of ServerModelListReplyContext(Of TuitionApplicantModel))
         ' A Nothing PupilID formats as an empty value ("PupilID=&Status=...").
-        Dim QueryString As String = String.Format("PupilID={0}&Status={1}", PupilID, Status)
+        Dim QueryString As String = String.Format("PupilID={0}&Status={1}", PupilID, Uri.EscapeDataString(If(Status, String.Empty)))
         Dim ModelList As ServerModelListReplyContext(Of TuitionApplicantModel) = Await GetModelListAsync(Of TuitionApplicantModel)("TuitionApplicant/GetTuitionApplicantModelListByPupilIDStatus", QueryString).ConfigureAwait(False)
         Return ModelList
     End Function
