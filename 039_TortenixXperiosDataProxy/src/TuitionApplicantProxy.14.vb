@@ -184,7 +184,7 @@ Partial Public Class TuitionApplicantProxy
                                     SqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     SqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    SqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", TuitionApplicantModel.LastSyncDateTime)
+                                    SqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", TuitionApplicantModel.LastSyncDateTime))
                                 End If
 
                                 Await SqlUpdate.ExecuteNonQueryAsync
@@ -284,7 +284,7 @@ Partial Public Class TuitionApplicantProxy
                                     ' text used for the other date columns.
                                     SqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    SqlInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    SqlInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     SqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", TuitionApplicantModel.LastSyncDateTime))
                                 End If
 
@@ -295,7 +295,7 @@ Partial Public Class TuitionApplicantProxy
                                 SvrResp.Success = False
                                 SvrResp.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                 SvrResp.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SqlInsert)
-                                Exit For
+                                Return SvrResp
                             End Try
                         End If
                     Next
@@ -306,6 +306,7 @@ Partial Public Class TuitionApplicantProxy
                     SvrResp.Success = False
                     SvrResp.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                     SvrResp.ErrorContext.AdditionalInformation = "Connection String : " & conn.Connection.ConnectionString
+                    Return SvrResp
                 End Try
                 ' This is the only Commit in the method. Until it runs, rows written in this
                 ' batch are not visible to other connections.
