@@ -37,7 +37,7 @@ Partial Public Class TuitionApplicantProxy
     End Function
 
     Public Async Function GetTuitionApplicantModelListByAcademicYearAsync(AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicantModel))
-        Dim x As String = $"AcademicYear={AcademicYear}		"
+        Dim x As String = $"AcademicYear={AcademicYear}"
 
         Dim uri As String = "TuitionApplicant/GetTuitionApplicantModelListByAcademicYear"
 
@@ -45,7 +45,7 @@ Partial Public Class TuitionApplicantProxy
     End Function
 
     Public Async Function GetTuitionApplicantModelListByActivityAsync(Activity As Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicantModel))
-        Dim x As String = $"Activity={Activity}		"
+        Dim x As String = $"Activity={Activity}"
 
         Dim uri As String = "TuitionApplicant/GetTuitionApplicantModelListByActivity"
 
@@ -53,7 +53,7 @@ Partial Public Class TuitionApplicantProxy
     End Function
 
     Public Async Function GetTuitionApplicantModelListByActivityPlanAsync(ActivityPlan As Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicantModel))
-        Dim x As String = $"ActivityPlan={ActivityPlan}		"
+        Dim x As String = $"ActivityPlan={ActivityPlan}"
 
         Dim uri As String = "TuitionApplicant/GetTuitionApplicantModelListByActivityPlan"
 
