@@ -112,7 +112,15 @@ Partial Public Class TuitionApplicantProxy
                 Dim tableCommands As List(Of String) = TuitionApplicantModel.GetCreateSQLite(UseMasterDatabase)
 
                 For Each tableCommand As String In tableCommands
-                    LocalDatabase.ExecuteLocalSQL(tableCommand, LocalDB.Connection)
+                    Dim createTableResult As Core.ServerReplyContext = LocalDatabase.ExecuteLocalSQL(tableCommand, LocalDB.Connection)
+                    If Not createTableResult.Success Then
+
+                        rtnInstance.Success = False
+                        rtnInstance.ErrorContext = createTableResult.ErrorContext
+
+                        Return rtnInstance
+
+                    End If
                 Next
 
                 ' Marks the table as rebuilt; Success is left as it was set at the start.
