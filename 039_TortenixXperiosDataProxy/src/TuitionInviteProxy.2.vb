@@ -13,9 +13,9 @@ Partial Public Class TuitionInviteProxy
     ''' (异步)通过所属科目主键索引模型列表
     ''' </summary>
     Public Async Function GetTuitionInviteModelListBySubjectAsync(Subject As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
-        ' The filter goes as one string: the key, "=", the Guid, then two tab characters. All
-        ' four lookups use this same shape.
-        Dim args As String = $"Subject={Subject}{vbTab}{vbTab}"
+        ' The filter goes as one string: the key, "=", then the Guid. All four lookups use this
+        ' same shape.
+        Dim args As String = $"Subject={Subject}"
         ' Because of ConfigureAwait(False), the code after Await may run on a different thread
         ' than the caller's.
         Dim reply As ServerModelListReplyContext(Of TuitionInviteModel) = Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListBySubject", args).ConfigureAwait(False)
@@ -25,7 +25,7 @@ Partial Public Class TuitionInviteProxy
     ''' (异步)通过所属学费补贴主键索引模型列表
     ''' </summary>
     Public Async Function GetTuitionInviteModelListByTuitionSubsidyAsync(TuitionSubsidy As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
-        Dim args As String = $"TuitionSubsidy={TuitionSubsidy}{vbTab}{vbTab}"
+        Dim args As String = $"TuitionSubsidy={TuitionSubsidy}"
         Dim reply As ServerModelListReplyContext(Of TuitionInviteModel) = Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByTuitionSubsidy", args).ConfigureAwait(False)
         Return reply
     End Function
@@ -33,7 +33,7 @@ Partial Public Class TuitionInviteProxy
     ''' (异步)通过所属聘用补贴主键索引模型列表
     ''' </summary>
     Public Async Function GetTuitionInviteModelListByHireSubsidyAsync(HireSubsidy As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
-        Dim args As String = $"HireSubsidy={HireSubsidy}{vbTab}{vbTab}"
+        Dim args As String = $"HireSubsidy={HireSubsidy}"
         Dim reply As ServerModelListReplyContext(Of TuitionInviteModel) = Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByHireSubsidy", args).ConfigureAwait(False)
         Return reply
     End Function
@@ -41,7 +41,7 @@ Partial Public Class TuitionInviteProxy
     ''' (异步)通过所属学费申请主键索引模型列表
     ''' </summary>
     Public Async Function GetTuitionInviteModelListByTuitionApplicantAsync(TuitionApplicant As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
-        Dim args As String = $"TuitionApplicant={TuitionApplicant}{vbTab}{vbTab}"
+        Dim args As String = $"TuitionApplicant={TuitionApplicant}"
         Dim reply As ServerModelListReplyContext(Of TuitionInviteModel) = Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByTuitionApplicant", args).ConfigureAwait(False)
         Return reply
     End Function
