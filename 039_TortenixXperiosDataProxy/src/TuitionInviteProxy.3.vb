@@ -11,6 +11,6 @@ Partial Public Class TuitionInviteProxy
     Public Async Function UpdateTuitionInviteToSyncAsync(RecordInSync As Boolean, TuitionInviteModel As TuitionInviteModel) As Task(Of ServerReplyContext)
         ' Wraps the single invitation in a one-item list so the list-based update serves both
         ' cases.
-        Return Await Me.UpdateTuitionInviteListToSyncAsync(RecordInSync, New List(Of TuitionInviteModel) From {TuitionInviteModel})
+        Return Await Me.UpdateTuitionInviteListToSyncAsync(RecordInSync, New List(Of TuitionInviteModel) From {TuitionInviteModel}).ConfigureAwait(False)
     End Function
 End Class
