@@ -226,7 +226,7 @@ Partial Public Class TuitionInviteProxy
                                 Else
                                     ' flag record as modified
                                     UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", TuitionInviteModel.LastSyncDateTime)
+                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{TuitionInviteModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await UpdateCommand.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -279,7 +279,7 @@ Partial Public Class TuitionInviteProxy
                                     InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
                                     ' flag record as modified
-                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{TuitionInviteModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
                                 Await InsertCommand.ExecuteNonQueryAsync
@@ -287,11 +287,9 @@ Partial Public Class TuitionInviteProxy
                                 ServerReplyContext.Success = False
                                 ServerReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                 ServerReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCommand)
-                                ' An insert failure only leaves the loop, unlike the select and
-                                ' update failures, which return. Execution still reaches Commit,
-                                ' so rows written earlier in this batch are kept, later models are
-                                ' not processed, and the reply reports failure.
-                                Exit For
+                                ' An insert failure returns, like the select and update failures, so the
+                                ' rows written earlier in this batch are rolled back.
+                                Return ServerReplyContext
                             End Try
 
                         End If
@@ -301,13 +299,13 @@ Partial Public Class TuitionInviteProxy
                     ServerReplyContext.Success = False
                     ServerReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                     ' A failure outside the per-command handlers records the connection string
-                    ' instead of a command. Control then falls through to Commit.
+                    ' instead of a command. The method then returns before Commit.
                     ServerReplyContext.ErrorContext.AdditionalInformation = $"Connection String : {DatabaseConnection.Connection.ConnectionString}"
+                    Return ServerReplyContext
                 End Try
 
-                ' This is reached after the whole list is processed, after an insert failure, or
-                ' after the outer catch. In the last two cases Success is False, yet the rows
-                ' already written are still committed.
+                ' This is reached only after the whole list is processed. The failure paths
+                ' return before it, so nothing is committed for a failed call.
                 DatabaseTransaction.Commit()
 
             End Using
