@@ -10,10 +10,9 @@ Partial Public Class TuitionInviteProxy
     ''' handling here.
     ''' </summary>
     Public Async Function GetTuitionInviteModelListByActivityPlanYearAsync(ActivityPlanYear As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
-        ' The Guid is written in its default hyphenated form after "ActivityPlanYear=", then
-        ' two tab characters; the other three methods use the same shape, so keep any format
-        ' change in step across all four.
-        Dim ParamString As String = $"ActivityPlanYear={ActivityPlanYear}{vbTab}{vbTab}"
+        ' The Guid is written in its default hyphenated form after "ActivityPlanYear="; the other
+        ' three methods use the same shape, so keep any format change in step across all four.
+        Dim ParamString As String = $"ActivityPlanYear={ActivityPlanYear}"
         ' ConfigureAwait(False) lets the rest run without returning to the caller's context.
         Dim Reply As ServerModelListReplyContext(Of TuitionInviteModel) = Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByActivityPlanYear", ParamString).ConfigureAwait(False)
         Return Reply
@@ -21,21 +20,21 @@ Partial Public Class TuitionInviteProxy
 
 
     Public Async Function GetTuitionInviteModelListByTuitionActivityRateAsync(TuitionActivityRate As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
-        Dim ParamString As String = $"TuitionActivityRate={TuitionActivityRate}{vbTab}{vbTab}"
+        Dim ParamString As String = $"TuitionActivityRate={TuitionActivityRate}"
         Dim Reply As ServerModelListReplyContext(Of TuitionInviteModel) = Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByTuitionActivityRate", ParamString).ConfigureAwait(False)
         Return Reply
     End Function
 
 
     Public Async Function GetTuitionInviteModelListByHireActivityRateAsync(HireActivityRate As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
-        Dim ParamString As String = $"HireActivityRate={HireActivityRate}{vbTab}{vbTab}"
+        Dim ParamString As String = $"HireActivityRate={HireActivityRate}"
         Dim Reply As ServerModelListReplyContext(Of TuitionInviteModel) = Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByHireActivityRate", ParamString).ConfigureAwait(False)
         Return Reply
     End Function
 
 
     Public Async Function GetTuitionInviteModelListByDebtorAsync(Debtor As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
-        Dim ParamString As String = $"Debtor={Debtor}{vbTab}{vbTab}"
+        Dim ParamString As String = $"Debtor={Debtor}"
         Dim Reply As ServerModelListReplyContext(Of TuitionInviteModel) = Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByDebtor", ParamString).ConfigureAwait(False)
         Return Reply
     End Function
