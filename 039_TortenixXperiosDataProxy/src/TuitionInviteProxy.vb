@@ -67,7 +67,12 @@ Partial Public Class TuitionInviteProxy
 
                 'Create the table
                 For Each SQL In TuitionInviteModel.GetCreateSQLite(UseMasterDatabase)
-                    LocalDatabase.ExecuteLocalSQL(SQL, Db.Connection)
+                    Dim CreateResult = LocalDatabase.ExecuteLocalSQL(SQL, Db.Connection)
+                    If Not CreateResult.Success Then
+                        Reply.Success = False
+                        Reply.ErrorContext = CreateResult.ErrorContext
+                        Return Reply
+                    End If
                 Next
                 Reply.ReplyObject = False
             End If
@@ -134,19 +139,19 @@ Partial Public Class TuitionInviteProxy
         Return Await Me.GetModelListAsync(Of TuitionInvite_SelectBookingElementsModel)("TuitionInvite/SelectBookingElements", QSString).ConfigureAwait(False)
     End Function
     Public Async Function GetTuitionInviteModelListByPupilIDAsync(PupilID As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
-        Dim QSString = String.Format("PupilID={0}		", PupilID)
+        Dim QSString = String.Format("PupilID={0}", PupilID)
         Return Await Me.GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByPupilID", QSString).ConfigureAwait(False)
     End Function
     Public Async Function GetTuitionInviteModelListByTuitionRemissionAsync(TuitionRemission As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
-        Dim QSString = String.Format("TuitionRemission={0}		", TuitionRemission)
+        Dim QSString = String.Format("TuitionRemission={0}", TuitionRemission)
         Return Await Me.GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByTuitionRemission", QSString).ConfigureAwait(False)
     End Function
     Public Async Function GetTuitionInviteModelListByHireRemissionAsync(HireRemission As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
-        Dim QSString = String.Format("HireRemission={0}		", HireRemission)
+        Dim QSString = String.Format("HireRemission={0}", HireRemission)
         Return Await Me.GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByHireRemission", QSString).ConfigureAwait(False)
     End Function
     Public Async Function GetTuitionInviteModelListByResourceGroupAsync(ResourceGroup As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
-        Dim QSString = String.Format("ResourceGroup={0}		", ResourceGroup)
+        Dim QSString = String.Format("ResourceGroup={0}", ResourceGroup)
         Return Await Me.GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByResourceGroup", QSString).ConfigureAwait(False)
     End Function
 End Class
