@@ -38,7 +38,7 @@ Public Class UserAccountProxy
 
     Public Async Function GetUserAccountModelListByUserIDAsync(ByVal UserID As Guid) As Task(Of ServerModelListReplyContext(Of UserAccountModel))
         ' Build URL query string.
-        Dim args As String = $"UserID={UserID}{vbTab}{vbTab}"
+        Dim args As String = $"UserID={UserID}"
         Return Await GetModelListAsync(Of UserAccountModel)("UserAccount/GetUserAccountModelListByUserID", args).ConfigureAwait(False)
     End Function
 
