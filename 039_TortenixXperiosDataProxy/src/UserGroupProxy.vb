@@ -71,7 +71,12 @@ Partial Public Class UserGroupProxy
                 'Create table
                 Dim createSQL As List(Of String) = UserGroupModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each s In createSQL
-                    LocalDatabase.ExecuteLocalSQL(s, localConnection.Connection)
+                    Dim createResponse = LocalDatabase.ExecuteLocalSQL(s, localConnection.Connection)
+                    If Not createResponse.Success Then
+                        rc.Success = False
+                        rc.ErrorContext = createResponse.ErrorContext
+                        Return rc
+                    End If
                 Next
                 ' False tells the caller the table is new and empty, so a full resync is required
                 ' rather than an incremental one.
@@ -168,7 +173,7 @@ Partial Public Class UserGroupProxy
                                     cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", item.LastSyncDateTime)
+                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", item.LastSyncDateTime))
                                 End If
                                 Await cmdUpdate.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -187,7 +192,7 @@ Partial Public Class UserGroupProxy
                                     cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", item.LastSyncDateTime))
                                 End If
                                 Await cmdInsert.ExecuteNonQueryAsync
@@ -197,7 +202,7 @@ Partial Public Class UserGroupProxy
                                 rc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsert)
                                 ' An insert failure stops the loop, so later items in the list are
                                 ' not written.
-                                Exit For
+                                Return rc
                             End Try
 
                         End If
@@ -209,6 +214,7 @@ Partial Public Class UserGroupProxy
                     rc.Success = False
                     rc.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
                     rc.ErrorContext.AdditionalInformation = "Connection String : " & DBCon.Connection.ConnectionString
+                    Return rc
                 End Try
                 Trans.Commit()
 
