@@ -87,7 +87,12 @@ Partial Public Class UserGroupRightProxy : Inherits TortenixBaseProxy
                 Dim lstUpdateQuery As List(Of String) = UserGroupRightModel.GetCreateSQLite(Me.UseMasterDatabase)
 
                 For Each strExec As String In lstUpdateQuery
-                    LocalDatabase.ExecuteLocalSQL(strExec, dbConn.Connection)
+                    Dim dscCreate = LocalDatabase.ExecuteLocalSQL(strExec, dbConn.Connection)
+                    If Not dscCreate.Success Then
+                        strReturn.Success = False
+                        strReturn.ErrorContext = dscCreate.ErrorContext
+                        Return strReturn
+                    End If
                 Next
 
                 'Set the Reply Object
@@ -254,7 +259,7 @@ Partial Public Class UserGroupRightProxy : Inherits TortenixBaseProxy
                                     cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                    cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
 
                                 Await cmdUpdate.ExecuteNonQueryAsync
@@ -288,7 +293,7 @@ Partial Public Class UserGroupRightProxy : Inherits TortenixBaseProxy
                                     cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
 
@@ -637,7 +642,7 @@ Partial Public Class UserGroupRightProxy : Inherits TortenixBaseProxy
 
     Public Async Function GetUserGroupRightModelListByUserGroupAsync(UserGroup As Guid) As Task(Of ServerModelListReplyContext(Of UserGroupRightModel))
 
-        Dim strQuery As String = String.Format("UserGroup={0}" & vbTab & vbTab, UserGroup)
+        Dim strQuery As String = String.Format("UserGroup={0}", UserGroup)
         Dim srmModels = Await Me.GetModelListAsync(Of UserGroupRightModel)("UserGroupRight/GetUserGroupRightModelListByUserGroup", strQuery).ConfigureAwait(False)
 
         Return srmModels
