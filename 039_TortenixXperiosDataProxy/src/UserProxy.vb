@@ -86,7 +86,12 @@ Partial Public Class UserProxy
                 ' flag so that it builds the matching table.
                 oSQL = UserModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each sSQL As String In oSQL
-                    LocalDatabase.ExecuteLocalSQL(sSQL, oDBConn.Connection)
+                    oSR = LocalDatabase.ExecuteLocalSQL(sSQL, oDBConn.Connection)
+                    If Not oSR.Success Then
+                        oTASR.Success = False
+                        oTASR.ErrorContext = oSR.ErrorContext
+                        Return oTASR
+                    End If
                 Next
                 ' False tells the caller that the table was just created or rebuilt rather
                 ' than already current at this version.
@@ -155,23 +160,23 @@ Partial Public Class UserProxy
     End Function
     Public Async Function GetUserModelListByTownAsync(ByVal Town As String, ByVal UserDependantsMask As Integer) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of UserModel))
         Dim sParams As String
-        sParams = $"Town={Town}&UserDependantsMask={UserDependantsMask}"
+        sParams = $"Town={Uri.EscapeDataString(If(Town, String.Empty))}&UserDependantsMask={UserDependantsMask}"
         Return Await GetModelListAsync(Of UserModel)("User/GetUserModelListByTown", sParams).ConfigureAwait(False)
     End Function
     Public Async Function GetUserModelListByEmailAsync(ByVal Email As String, ByVal UserDependantsMask As Integer) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of UserModel))
         Dim sParams As String
-        sParams = $"Email={Email}&UserDependantsMask={UserDependantsMask}"
+        sParams = $"Email={Uri.EscapeDataString(If(Email, String.Empty))}&UserDependantsMask={UserDependantsMask}"
         Return Await GetModelListAsync(Of UserModel)("User/GetUserModelListByEmail", sParams).ConfigureAwait(False)
     End Function
     Public Async Function GetUserModelListByWorkEmailAsync(ByVal WorkEmail As String, ByVal UserDependantsMask As Integer) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of UserModel))
         Dim sParams As String
-        sParams = $"WorkEmail={WorkEmail}&UserDependantsMask={UserDependantsMask}"
+        sParams = $"WorkEmail={Uri.EscapeDataString(If(WorkEmail, String.Empty))}&UserDependantsMask={UserDependantsMask}"
         Return Await GetModelListAsync(Of UserModel)("User/GetUserModelListByWorkEmail", sParams).ConfigureAwait(False)
     End Function
     Public Async Function GetUserModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmailAsync(ByVal Individual As Boolean, ByVal ContactName As String, ByVal FirstName As String, ByVal LastName As String, ByVal Email As String, ByVal FinanceEmail As String, ByVal UserDependantsMask As Integer) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of UserModel))
         Dim sParams As String
         ' Booleans in this query string are sent as True or False text.
-        sParams = $"Individual={Individual}&ContactName={ContactName}&FirstName={FirstName}&LastName={LastName}&Email={Email}&FinanceEmail={FinanceEmail}&UserDependantsMask={UserDependantsMask}"
+        sParams = $"Individual={Individual}&ContactName={Uri.EscapeDataString(If(ContactName, String.Empty))}&FirstName={Uri.EscapeDataString(If(FirstName, String.Empty))}&LastName={Uri.EscapeDataString(If(LastName, String.Empty))}&Email={Uri.EscapeDataString(If(Email, String.Empty))}&FinanceEmail={Uri.EscapeDataString(If(FinanceEmail, String.Empty))}&UserDependantsMask={UserDependantsMask}"
         Return Await GetModelListAsync(Of UserModel)("User/GetUserModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmail", sParams).ConfigureAwait(False)
     End Function
 
@@ -321,7 +326,7 @@ Partial Public Class UserProxy
                                 oUpdateCOmm.Parameters.AddWithValue("@LastSyncDateTime", Date.Now.ToString("yyyy-MM-dd HH:mm:ss.fff"))
                             Else
                                 oUpdateCOmm.Parameters.AddWithValue("@ModifiedDateTime", Date.Now.ToString("yyyy-MM-dd HH:mm:ss.fff"))
-                                oUpdateCOmm.Parameters.AddWithValue("@LastSyncDateTime", oModel.LastSyncDateTime)
+                                oUpdateCOmm.Parameters.AddWithValue("@LastSyncDateTime", oModel.LastSyncDateTime.ToString("yyyy-MM-dd HH:mm:ss.fff"))
                             End If
                             Await oUpdateCOmm.ExecuteNonQueryAsync()
                         Catch ex As Exception
@@ -367,7 +372,7 @@ Partial Public Class UserProxy
                             Else
                                 ' ModifiedDateTime is non-null here, which marks the new row
                                 ' as a local change not yet synced.
-                                oInsertCOmm.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                oInsertCOmm.Parameters.AddWithValue("@ModifiedDateTime", Date.Now.ToString("yyyy-MM-dd HH:mm:ss.fff"))
                                 oInsertCOmm.Parameters.AddWithValue("@LastSyncDateTime", oModel.LastSyncDateTime.ToString("yyyy-MM-dd HH:mm:ss.fff"))
                             End If
                             Await oInsertCOmm.ExecuteNonQueryAsync()
@@ -375,7 +380,7 @@ Partial Public Class UserProxy
                             oSR.Success = False
                             oSR.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                             oSR.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(oInsertCOmm)
-                            Exit For
+                            Return oSR
                         End Try
                     End If
 
@@ -666,31 +671,31 @@ Partial Public Class UserProxy
 
     Public Async Function GetUserModelListByAreaAsync(ByVal Area As Guid, ByVal UserDependantsMask As Integer) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of UserModel))
         Dim sParams As String
-        sParams = $"Area={Area}&UserDependantsMask={UserDependantsMask}		"
+        sParams = $"Area={Area}&UserDependantsMask={UserDependantsMask}"
         Return Await GetModelListAsync(Of UserModel)("User/GetUserModelListByArea", sParams).ConfigureAwait(False)
     End Function
 
     Public Async Function GetUserModelListByUserIDAsync(ByVal UserID As Guid, ByVal UserDependantsMask As Integer) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of UserModel))
         Dim sParams As String
-        sParams = $"UserID={UserID}&UserDependantsMask={UserDependantsMask}		"
+        sParams = $"UserID={UserID}&UserDependantsMask={UserDependantsMask}"
         Return Await GetModelListAsync(Of UserModel)("User/GetUserModelListByUserID", sParams).ConfigureAwait(False)
     End Function
 
     Public Async Function GetUserModelListByContactNameContactIDAsync(ByVal ContactName As String, ByVal ContactID As Guid, ByVal UserDependantsMask As Integer) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of UserModel))
         Dim sParams As String
-        sParams = $"ContactName={ContactName}&ContactID={ContactID}&UserDependantsMask={UserDependantsMask}"
+        sParams = $"ContactName={Uri.EscapeDataString(If(ContactName, String.Empty))}&ContactID={ContactID}&UserDependantsMask={UserDependantsMask}"
         Return Await GetModelListAsync(Of UserModel)("User/GetUserModelListByContactNameContactID", sParams).ConfigureAwait(False)
     End Function
 
     Public Async Function GetUserModelListByLastNameContactIDAsync(ByVal LastName As String, ByVal ContactID As Guid, ByVal UserDependantsMask As Integer) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of UserModel))
         Dim sParams As String
-        sParams = $"LastName={LastName}&ContactID={ContactID}&UserDependantsMask={UserDependantsMask}"
+        sParams = $"LastName={Uri.EscapeDataString(If(LastName, String.Empty))}&ContactID={ContactID}&UserDependantsMask={UserDependantsMask}"
         Return Await GetModelListAsync(Of UserModel)("User/GetUserModelListByLastNameContactID", sParams).ConfigureAwait(False)
     End Function
 
     Public Async Function GetUserModelListByPostCodeAsync(ByVal PostCode As String, ByVal UserDependantsMask As Integer) As System.Threading.Tasks.Task(Of ServerModelListReplyContext(Of UserModel))
         Dim sParams As String
-        sParams = $"PostCode={PostCode}&UserDependantsMask={UserDependantsMask}"
+        sParams = $"PostCode={Uri.EscapeDataString(If(PostCode, String.Empty))}&UserDependantsMask={UserDependantsMask}"
         Return Await GetModelListAsync(Of UserModel)("User/GetUserModelListByPostCode", sParams).ConfigureAwait(False)
     End Function
 
