@@ -74,6 +74,11 @@ Public Class UserRightProxy
                 Dim SQL As List(Of String) = UserRightModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sql2Execute In SQL
                     Dim Response1 As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql2Execute, dbconn.Connection)
+                    If Not Response1.Success Then
+                        SRC.Success = False
+                        SRC.ErrorContext = Response1.ErrorContext
+                        Return SRC
+                    End If
                 Next
 
                 SRC.ReplyObject = False
@@ -126,7 +131,7 @@ Public Class UserRightProxy
     Public Async Function SelectByUserFunctionKeyAsync(UserID As Guid, FunctionKey As String) As Task(Of ServerModelListReplyContext(Of UserRight_SelectByUserFunctionKeyModel))
 
         ' The Guid is interpolated in its default hyphenated 8-4-4-4-12 form.
-        Dim SQ As String = $"UserID={UserID}&FunctionKey={FunctionKey}"
+        Dim SQ As String = $"UserID={UserID}&FunctionKey={Uri.EscapeDataString(If(FunctionKey, String.Empty))}"
 
         Return Await MyBase.GetModelListAsync(Of UserRight_SelectByUserFunctionKeyModel)("UserRight/SelectByUserFunctionKey", SQ).ConfigureAwait(False)
     End Function
@@ -211,7 +216,7 @@ Public Class UserRightProxy
                                     sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     sqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                                    sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
 
                                 Await sqlUpdate.ExecuteNonQueryAsync
@@ -232,7 +237,7 @@ Public Class UserRightProxy
                                     sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
                                     sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
 
@@ -241,7 +246,7 @@ Public Class UserRightProxy
                                 SRC.Success = False
                                 SRC.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 SRC.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlInsert)
-                                Exit For
+                                Return SRC
                             End Try
                         End If
                     Next
@@ -249,6 +254,7 @@ Public Class UserRightProxy
                     SRC.Success = False
                     SRC.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     SRC.ErrorContext.AdditionalInformation = "Connection String : " & sqlConnection.Connection.ConnectionString
+                    Return SRC
                 End Try
                 transaction.Commit()
             End Using
@@ -484,14 +490,14 @@ Public Class UserRightProxy
 
     Public Async Function GetUserRightModelListByUserIDAsync(UserID As Guid) As Task(Of ServerModelListReplyContext(Of UserRightModel))
 
-        Dim SQ As String = $"UserID={UserID}		"
+        Dim SQ As String = $"UserID={UserID}"
 
         Return Await MyBase.GetModelListAsync(Of UserRightModel)("UserRight/GetUserRightModelListByUserID", SQ).ConfigureAwait(False)
     End Function
 
     Public Async Function GetUserRightModelListByUserGroupAsync(UserGroup As Guid) As Task(Of ServerModelListReplyContext(Of UserRightModel))
 
-        Dim SQ As String = $"UserGroup={UserGroup}		"
+        Dim SQ As String = $"UserGroup={UserGroup}"
 
         Return Await MyBase.GetModelListAsync(Of UserRightModel)("UserRight/GetUserRightModelListByUserGroup", SQ).ConfigureAwait(False)
     End Function
