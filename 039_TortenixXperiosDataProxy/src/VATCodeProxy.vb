@@ -75,7 +75,12 @@ Public Class VATCodeProxy
                 'Add/ReAdd the table
                 Dim CreateSQLite As List(Of String) = VATCodeModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each SQL As String In CreateSQLite
-                    LocalDatabase.ExecuteLocalSQL(SQL, db.Connection)
+                    Dim createResult = LocalDatabase.ExecuteLocalSQL(SQL, db.Connection)
+                    If createResult.Success = False Then
+                        Result.Success = False
+                        Result.ErrorContext = createResult.ErrorContext
+                        Return Result
+                    End If
                 Next
 
                 ' False with Success still True means the table was created or recreated
@@ -176,7 +181,7 @@ Public Class VATCodeProxy
                                     cmdUpdateItem.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     cmdUpdateItem.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    cmdUpdateItem.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+                                    cmdUpdateItem.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
                                 End If
 
                                 Await cmdUpdateItem.ExecuteNonQueryAsync()
@@ -199,7 +204,7 @@ Public Class VATCodeProxy
                                     cmdInsertItem.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cmdInsertItem.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    cmdInsertItem.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    cmdInsertItem.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     cmdInsertItem.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
                                 End If
                                 Await cmdInsertItem.ExecuteNonQueryAsync()
@@ -207,10 +212,9 @@ Public Class VATCodeProxy
                                 ReplyObj.Success = False
                                 ReplyObj.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 ReplyObj.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdInsertItem)
-                                ' An insert failure only leaves the loop. The rows written
-                                ' before it are still committed below, and the reply carries
-                                ' the error.
-                                Exit For
+                                ' Returning before the commit rolls back the rows written
+                                ' earlier in this batch, and the reply carries the error.
+                                Return ReplyObj
                             End Try
 
                         End If
@@ -220,6 +224,7 @@ Public Class VATCodeProxy
                     ReplyObj.Success = False
                     ReplyObj.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     ReplyObj.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
+                    Return ReplyObj
                 End Try
 
                 ' Moving this here as it doesn;t make sense for each customer insert/update to have their own transaction.
