@@ -87,7 +87,12 @@ Public Class VenueRoomProxy
                 'Create Table
                 Dim SQLList = VenueRoomModel.GetCreateSQLite(UseMasterDatabase)
                 For Each SQL In SQLList
-                    LocalDatabase.ExecuteLocalSQL(SQL, DBC.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQL, DBC.Connection)
+                    If Not CreateReply.Success Then
+                        OR0.Success = False
+                        OR0.ErrorContext = CreateReply.ErrorContext
+                        Return OR0
+                    End If
                 Next
 
                 ' False tells the caller the table was created fresh in this call.
@@ -234,7 +239,7 @@ Public Class VenueRoomProxy
                                                 CommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             Else
                                                 CommandUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                                CommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", VenueRoomModel.LastSyncDateTime)
+                                                CommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", VenueRoomModel.LastSyncDateTime))
                                             End If
 
                                             Await CommandUpdate.ExecuteNonQueryAsync
@@ -261,7 +266,7 @@ Public Class VenueRoomProxy
                                                 CommandInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 CommandInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             Else
-                                                CommandInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                                CommandInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                                 CommandInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", VenueRoomModel.LastSyncDateTime))
                                             End If
 
@@ -270,7 +275,7 @@ Public Class VenueRoomProxy
                                             OR1.Success = False
                                             OR1.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             OR1.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(CommandInsert)
-                                            Exit For
+                                            Return OR1
                                         End Try
                                     End If
 
@@ -280,6 +285,7 @@ Public Class VenueRoomProxy
                                 OR1.Success = False
                                 OR1.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 OR1.ErrorContext.AdditionalInformation = "Connection String : " & DBC.Connection.ConnectionString
+                                Return OR1
                             End Try
 
                             SqlTran.Commit()
@@ -550,7 +556,7 @@ Public Class VenueRoomProxy
     End Function
 
     Public Async Function GetVenueRoomModelListByVenueIDAsync(VenueID As Guid) As Task(Of ServerModelListReplyContext(Of VenueRoomModel))
-        Dim QueryString As String = String.Format("VenueID={0}" & vbTab & vbTab, VenueID)
+        Dim QueryString As String = String.Format("VenueID={0}", VenueID)
         Return Await GetModelListAsync(Of VenueRoomModel)("VenueRoom/GetVenueRoomModelListByVenueID", QueryString).ConfigureAwait(False)
     End Function
 
