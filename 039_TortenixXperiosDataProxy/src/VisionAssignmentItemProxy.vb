@@ -82,7 +82,12 @@ Public Partial Class VisionAssignmentItemProxy
                 ' connection, outside any transaction.
                 Dim SQLs = Models.VisionAssignmentItemModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each SQL In SQLs
-                    LocalDatabase.ExecuteLocalSQL(SQL, Db.Connection)
+                    Dim ResultCreate As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQL, Db.Connection)
+                    if ResultCreate.Success = False Then
+                        Reply.Success = False
+                        Reply.ErrorContext = ResultCreate.ErrorContext
+                        Return Reply
+                    End If
                 Next
                 Reply.ReplyObject = false
              End If
@@ -185,7 +190,7 @@ Public Partial Class VisionAssignmentItemProxy
                                     End Using
                                 Catch ex As Exception
                                     ' A failed existence check returns at once, before trn.Commit
-                                    ' is reached, unlike the insert failure path below.
+                                    ' is reached, like the other failure paths below.
                                     Reply.Success = False
                                     Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                     Reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlCheck)
@@ -210,7 +215,7 @@ Public Partial Class VisionAssignmentItemProxy
                                             SqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss.fff"))
                                         Else
                                             SqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss.fff"))
-                                            SqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", ModitemJob.LastSyncDateTime)
+                                            SqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ModitemJob.LastSyncDateTime))
                                         End If
 
                                         ' The update filters on the same key it sets, so a row's
@@ -238,7 +243,7 @@ Public Partial Class VisionAssignmentItemProxy
                                             SqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                             SqlInsert.Parameters.AddWithValue("@LastSyncDateTime", DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss.fff"))
                                         Else
-                                            SqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                            SqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss.fff"))
                                             SqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ModitemJob.LastSyncDateTime))
                                         End If
 
@@ -248,21 +253,19 @@ Public Partial Class VisionAssignmentItemProxy
                                         Reply.Success = False
                                         Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                         Reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SqlInsert)
-                                        ' An insert failure leaves the loop instead of returning,
-                                        ' so execution still reaches trn.Commit. Rows written
-                                        ' earlier in this call are then committed while
-                                        ' Reply.Success is False.
-                                        Exit For
+                                        ' Returning before the commit rolls back the rows written earlier in this batch.
+                                        Return Reply
                                     End Try
                                 End If
                             Next
                         Catch ex As Exception
                             ' This catch covers failures outside the per-command handlers and
-                            ' attaches the connection string for diagnosis. Execution still
-                            ' continues to trn.Commit afterwards.
+                            ' attaches the connection string for diagnosis, then returns before
+                            ' trn.Commit.
                             Reply.Success = False
                             Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                             Reply.ErrorContext.AdditionalInformation = "Connection String : " & Db.Connection.ConnectionString
+                            Return Reply
                         End Try
                         'Insert or Update records as required
                     End Using
@@ -478,11 +481,11 @@ Public Partial Class VisionAssignmentItemProxy
         Return Await Me.GetModelAsync(Of VisionAssignmentItemModel)("VisionAssignmentItem", Arguments).ConfigureAwait(False)
     End Function
     Public Async Function GetVisionAssignmentItemModelListByVisionAssignmentAsync(VisionAssignment As Guid) As Task(Of ServerModelListReplyContext(Of VisionAssignmentItemModel))
-        Dim Arguments = String.Format ("VisionAssignment={0}" & vbTab & vbTab, VisionAssignment)
+        Dim Arguments = String.Format ("VisionAssignment={0}", VisionAssignment)
         Return Await Me.GetModelListAsync(Of VisionAssignmentItemModel)("VisionAssignmentItem/GetVisionAssignmentItemModelListByVisionAssignment", Arguments).ConfigureAwait(False)
     End Function
     Public Async Function GetVisionAssignmentItemModelListByVisionWorkflowItemAsync(VisionWorkflowItem As Guid) As Task(Of ServerModelListReplyContext(Of VisionAssignmentItemModel))
-        Dim Arguments = String.Format ("VisionWorkflowItem={0}" & vbTab & vbTab, VisionWorkflowItem)
+        Dim Arguments = String.Format ("VisionWorkflowItem={0}", VisionWorkflowItem)
         Return Await Me.GetModelListAsync(Of VisionAssignmentItemModel)("VisionAssignmentItem/GetVisionAssignmentItemModelListByVisionWorkflowItem", Arguments).ConfigureAwait(False)
     End Function
     Public Async Function GetVisionAssignmentItemModelListByVisionAssignmentVisionWorkflowItemAsync(VisionAssignment As Guid, VisionWorkflowItem As Guid) As Task(Of ServerModelListReplyContext(Of VisionAssignmentItemModel))
