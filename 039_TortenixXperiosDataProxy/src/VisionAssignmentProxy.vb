@@ -70,7 +70,12 @@ Public Class VisionAssignmentProxy
                 Dim sSQL = VisionAssignmentModel.GetCreateSQLite(UseMasterDatabase)
 
                 For Each s In sSQL
-                    LocalDatabase.ExecuteLocalSQL(s, conn.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(s, conn.Connection)
+                    If Not createReply.Success Then
+                        src.Success = False
+                        src.ErrorContext = createReply.ErrorContext
+                        Return src
+                    End If
                 Next
                 src.ReplyObject = False
             End If
@@ -121,31 +126,31 @@ Public Class VisionAssignmentProxy
     End Function
 
     Public Async Function GetVisionAssignmentModelListByTeacherIDAsync(ByVal TeacherID As Guid, ByVal VisionAssignmentDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
-        Dim predicate = $"TeacherID={TeacherID}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}		"
+        Dim predicate = $"TeacherID={TeacherID}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}"
         Dim src = Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByTeacherID", predicate).ConfigureAwait(False)
         Return src
     End Function
 
     Public Async Function GetVisionAssignmentModelListByModeratorAsync(ByVal Moderator As Guid, ByVal VisionAssignmentDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
-        Dim predicate = $"Moderator={Moderator}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}		"
+        Dim predicate = $"Moderator={Moderator}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}"
         Dim src = Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByModerator", predicate).ConfigureAwait(False)
         Return src
     End Function
 
     Public Async Function GetVisionAssignmentModelListByPartnerAsync(ByVal Partner As Guid, ByVal VisionAssignmentDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
-        Dim predicate = $"Partner={Partner}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}		"
+        Dim predicate = $"Partner={Partner}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}"
         Dim src = Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByPartner", predicate).ConfigureAwait(False)
         Return src
     End Function
 
     Public Async Function GetVisionAssignmentModelListByVisionPeriodAsync(ByVal VisionPeriod As Guid, ByVal VisionAssignmentDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
-        Dim predicate = $"VisionPeriod={VisionPeriod}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}		"
+        Dim predicate = $"VisionPeriod={VisionPeriod}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}"
         Dim src = Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByVisionPeriod", predicate).ConfigureAwait(False)
         Return src
     End Function
 
     Public Async Function GetVisionAssignmentModelListByVisionWorkflowAsync(ByVal VisionWorkflow As Guid, ByVal VisionAssignmentDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
-        Dim predicate = $"VisionWorkflow={VisionWorkflow}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}		"
+        Dim predicate = $"VisionWorkflow={VisionWorkflow}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}"
         Dim src = Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByVisionWorkflow", predicate).ConfigureAwait(False)
         Return src
     End Function
@@ -317,7 +322,7 @@ Public Class VisionAssignmentProxy
                                     ucom.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     ucom.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    ucom.Parameters.AddWithValue("@LastSyncDateTime", CType(model, BaseModel).LastSyncDateTime)
+                                    ucom.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", CType(model, BaseModel).LastSyncDateTime))
                                 End If
 
                                 Await ucom.ExecuteNonQueryAsync
@@ -352,7 +357,7 @@ Public Class VisionAssignmentProxy
                                     icom.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     icom.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    icom.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    icom.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     icom.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", CType(model, BaseModel).LastSyncDateTime))
                                 End If
 
@@ -361,10 +366,8 @@ Public Class VisionAssignmentProxy
                                 src.Success = False
                                 src.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 src.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(icom)
-                                ' Exit For ends the loop but Commit below still runs. Rows
-                                ' written before this model are kept while src reports the
-                                ' failure.
-                                Exit For
+                                ' Returning before the commit rolls back the rows written earlier in this batch.
+                                Return src
                             End Try
                         End If
 
@@ -374,9 +377,8 @@ Public Class VisionAssignmentProxy
                     src.Success = False
                     src.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     src.ErrorContext.AdditionalInformation = "Connection String : " & conn.Connection.ConnectionString
+                    Return src
                 End Try
-                ' This is also reached after the outer catch, so rows already written are
-                ' committed even when src carries an error.
                 tn.Commit()
             End Using
         End Using
