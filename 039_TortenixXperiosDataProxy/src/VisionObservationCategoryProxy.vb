@@ -80,7 +80,12 @@ Public Class VisionObservationCategoryProxy
 
                 ' Each statement is run in the order GetCreateSQLite returns them.
                 For Each sql As String In CreateTable
-                    LocalDatabase.ExecuteLocalSQL(sql, Conn.Connection)
+                    Dim CreateReply = LocalDatabase.ExecuteLocalSQL(sql, Conn.Connection)
+                    If Not CreateReply.Success Then
+                        result.Success = False
+                        result.ErrorContext = CreateReply.ErrorContext
+                        Return result
+                    End If
                 Next
                 result.ReplyObject = False
             End If
@@ -259,7 +264,7 @@ Public Class VisionObservationCategoryProxy
                                     InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{VisionObservationCategoryModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If
 
@@ -278,6 +283,7 @@ Public Class VisionObservationCategoryProxy
                     Result.Success = False
                     Result.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString)
                     Result.ErrorContext.AdditionalInformation = "Connection String : " & Conn.Connection.ConnectionString
+                    Return Result
                 End Try
                 TRN.Commit()
 
@@ -533,7 +539,7 @@ Public Class VisionObservationCategoryProxy
 
         Dim Parameters As String
 
-        Parameters = $"VisionObservationSection={VisionObservationSection}{vbTab}{vbTab}"
+        Parameters = $"VisionObservationSection={VisionObservationSection}"
 
 
         Return Await GetModelListAsync(Of VisionObservationCategoryModel)("VisionObservationCategory/GetVisionObservationCategoryModelListByVisionObservationSection", Parameters).ConfigureAwait(False)
