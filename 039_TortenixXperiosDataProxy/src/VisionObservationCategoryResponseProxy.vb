@@ -64,7 +64,12 @@ Partial Public Class VisionObservationCategoryResponseProxy
                 End If
                 Dim cSQL As List(Of String) = VisionObservationCategoryResponseModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each sSQL In cSQL
-                    ExecuteLocalSQL(sSQL, cdbc.Connection)
+                    Dim cCreateTable = ExecuteLocalSQL(sSQL, cdbc.Connection)
+                    If Not cCreateTable.Success Then
+                        ReplyObject.Success = False
+                        ReplyObject.ErrorContext = cCreateTable.ErrorContext
+                        Return ReplyObject
+                    End If
                 Next
                 ' False tells the caller the table was just created and is empty. True means it
                 ' already existed at the current version.
@@ -196,7 +201,7 @@ Partial Public Class VisionObservationCategoryResponseProxy
                                     cSQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     cSQLUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    cSQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", cVisionObservationCategoryResponse.LastSyncDateTime)
+                                    cSQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", cVisionObservationCategoryResponse.LastSyncDateTime))
                                 End If
 
                                 Await cSQLUpdate.ExecuteNonQueryAsync
@@ -217,7 +222,7 @@ Partial Public Class VisionObservationCategoryResponseProxy
                                     cSQLInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     cSQLInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    cSQLInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    cSQLInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     cSQLInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", cVisionObservationCategoryResponse.LastSyncDateTime))
                                 End If
                                 Await cSQLInsert.ExecuteNonQueryAsync
@@ -225,10 +230,8 @@ Partial Public Class VisionObservationCategoryResponseProxy
                                 cReply.Success = False
                                 cReply.ErrorContext = GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod().ToString)
                                 cReply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(cSQLInsert)
-                                ' An insert failure leaves the loop instead of returning. The
-                                ' Commit below still runs, so rows written before the failing one
-                                ' are kept.
-                                Exit For
+                                ' Returning before the commit rolls back the rows written earlier in this batch.
+                                Return cReply
                             End Try
                         End If
                     Next
@@ -236,10 +239,9 @@ Partial Public Class VisionObservationCategoryResponseProxy
                     cReply.Success = False
                     cReply.ErrorContext = GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod().ToString)
                     cReply.ErrorContext.AdditionalInformation = "Connection String : " & cDBC.Connection.ConnectionString
+                    Return cReply
                 End Try
 
-                ' Commit also runs after the outer Catch, so a failure caught there keeps whatever
-                ' was already written in this batch.
                 cTrans.Commit()
 
             End Using
@@ -483,7 +485,7 @@ Partial Public Class VisionObservationCategoryResponseProxy
 
     Public Async Function GetVisionObservationCategoryResponseModelListByVisionObservationCategoryAsync(VisionObservationCategory As Guid) As Task(Of ServerModelListReplyContext(Of VisionObservationCategoryResponseModel))
 
-        Dim SQLQuery As String = $"VisionObservationCategory={VisionObservationCategory}		"
+        Dim SQLQuery As String = $"VisionObservationCategory={VisionObservationCategory}"
 
         Dim cReply = Await GetModelListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseModelListByVisionObservationCategory", SQLQuery).ConfigureAwait(False)
         Return cReply
@@ -492,7 +494,7 @@ Partial Public Class VisionObservationCategoryResponseProxy
 
     Public Async Function GetVisionObservationCategoryResponseModelListByVisionObservationSectionResponseAsync(VisionObservationSectionResponse As Guid) As Task(Of ServerModelListReplyContext(Of VisionObservationCategoryResponseModel))
 
-        Dim SQLQuery As String = $"VisionObservationSectionResponse={VisionObservationSectionResponse}		"
+        Dim SQLQuery As String = $"VisionObservationSectionResponse={VisionObservationSectionResponse}"
 
         Dim cReply = Await GetModelListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseModelListByVisionObservationSectionResponse", SQLQuery).ConfigureAwait(False)
         Return cReply
