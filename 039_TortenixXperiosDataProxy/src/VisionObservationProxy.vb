@@ -71,7 +71,12 @@ Partial Public Class VisionObservationProxy
                 End If
                 Dim asCreateTable As List(Of String) = VisionObservationModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sSql As String In asCreateTable
-                    LocalDatabase.ExecuteLocalSQL(sSql, oConn.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(sSql, oConn.Connection)
+                    If Not createReply.Success Then
+                        voReply.Success = False
+                        voReply.ErrorContext = createReply.ErrorContext
+                        Return voReply
+                    End If
                 Next
                 voReply.ReplyObject = False
             End If
@@ -183,7 +188,7 @@ Partial Public Class VisionObservationProxy
                                     updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     updateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    updateCommand.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+                                    updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
                                 End If
                                 Await updateCommand.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -204,7 +209,7 @@ Partial Public Class VisionObservationProxy
                                     insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    insertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    insertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Model.LastSyncDateTime))
                                 End If
                                 Await insertCommand.ExecuteNonQueryAsync()
@@ -212,9 +217,8 @@ Partial Public Class VisionObservationProxy
                                 voReply.Success = False
                                 voReply.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                 voReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCommand)
-                                ' Exit For falls through to the Commit below. Rows written before
-                                ' this failed insert are committed, and later models are skipped.
-                                Exit For
+                                ' Returning before the commit rolls back the rows written earlier in this batch.
+                                Return voReply
                             End Try
                         End If
                     Next
@@ -222,9 +226,9 @@ Partial Public Class VisionObservationProxy
                     voReply.Success = False
                     voReply.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                     voReply.ErrorContext.AdditionalInformation = "Connection String : " & oConn.Connection.ConnectionString
+                    Return voReply
                 End Try
-                ' Runs after normal completion, after an insert failure, and after the outer
-                ' catch.
+                ' Runs only after normal completion; the failure paths return before it.
                 oTran.Commit()
 
             End Using
