@@ -93,7 +93,12 @@ Partial Public Class VisionObservationQuestionProxy
                 createSQLList = VisionObservationQuestionModel.GetCreateSQLite(UseMasterDatabase)
                 ' Each statement runs in list order on the same connection.
                 For Each createSQL As String In createSQLList
-                    LocalDatabase.ExecuteLocalSQL(createSQL, dbc.Connection)
+                    Dim createResult As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(createSQL, dbc.Connection)
+                    If Not createResult.Success Then
+                        ValidateResult.Success = False
+                        ValidateResult.ErrorContext = createResult.ErrorContext
+                        Return ValidateResult
+                    End If
                 Next
 
                 ValidateResult.ReplyObject = False
@@ -282,7 +287,7 @@ Partial Public Class VisionObservationQuestionProxy
                                     updateSqliteCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     updateSqliteCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    updateSqliteCommand.Parameters.AddWithValue("@LastSyncDateTime", item0.LastSyncDateTime)
+                                    updateSqliteCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", item0.LastSyncDateTime))
                                 End If
 
                                 ' OK now perform the update
@@ -328,7 +333,7 @@ Partial Public Class VisionObservationQuestionProxy
                                     insertSqliteCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertSqliteCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    insertSqliteCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    insertSqliteCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     insertSqliteCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", item0.LastSyncDateTime))
                                 End If
                                 ' OK now perform the insert
@@ -337,7 +342,7 @@ Partial Public Class VisionObservationQuestionProxy
                                 UpdateVisionObservationQuestionSync.Success = False
                                 UpdateVisionObservationQuestionSync.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 UpdateVisionObservationQuestionSync.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertSqliteCommand)
-                                Exit For
+                                Return UpdateVisionObservationQuestionSync
                             End Try
 
                         End If
@@ -348,6 +353,7 @@ Partial Public Class VisionObservationQuestionProxy
                     UpdateVisionObservationQuestionSync.Success = False
                     UpdateVisionObservationQuestionSync.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodInfo.GetCurrentMethod.ToString)
                     UpdateVisionObservationQuestionSync.ErrorContext.AdditionalInformation = "Connection String : " & dbc.Connection.ConnectionString
+                    Return UpdateVisionObservationQuestionSync
 
                 End Try
 
@@ -644,7 +650,7 @@ Partial Public Class VisionObservationQuestionProxy
 
     Public Async Function GetVisionObservationQuestionModelListByVisionObservationCategoryAsync(ByVal VisionObservationCategory As Guid) As Task(Of ServerModelListReplyContext(Of VisionObservationQuestionModel))
 
-        Dim urlSuffix As String = String.Format("VisionObservationCategory={0}" & vbTab & vbTab, VisionObservationCategory)
+        Dim urlSuffix As String = String.Format("VisionObservationCategory={0}", VisionObservationCategory)
 
         Return Await GetModelListAsync(Of VisionObservationQuestionModel)("VisionObservationQuestion/GetVisionObservationQuestionModelListByVisionObservationCategory", urlSuffix).ConfigureAwait(False)
 
