@@ -66,10 +66,14 @@ Public Class VisionObservationQuestionResponseProxy
                     End If
                 End If
                 Dim lSQL = Models.VisionObservationQuestionResponseModel.GetCreateSQLite(UseMasterDatabase)
-                ' The results of the create statements are not checked, so this path returns
-                ' Success even if a statement fails.
+                ' The first create statement that fails ends the rebuild with its error.
                 For Each lStr In lSQL
-                    LocalDatabase.ExecuteLocalSQL(lStr, lcon.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(lStr, lcon.Connection)
+                    If Not CreateReply.Success Then
+                        lReturn.Success = False
+                        lReturn.ErrorContext = CreateReply.ErrorContext
+                        Return lReturn
+                    End If
                 Next
                 lReturn.ReplyObject = False
             End If
@@ -178,7 +182,7 @@ Public Class VisionObservationQuestionResponseProxy
                                     lcmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     lcmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    lcmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", _VisionObservationQuestionResponseModel.LastSyncDateTime)
+                                    lcmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", _VisionObservationQuestionResponseModel.LastSyncDateTime))
                                 End If
                                 Await lcmdUpdate.ExecuteNonQueryAsync()
                             Catch ex As Exception
@@ -200,7 +204,7 @@ Public Class VisionObservationQuestionResponseProxy
                                     lcmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     lcmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
-                                    lcmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                    lcmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                     lcmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", _VisionObservationQuestionResponseModel.LastSyncDateTime))
                                 End If
                                 Await lcmdInsert.ExecuteNonQueryAsync()
@@ -208,11 +212,9 @@ Public Class VisionObservationQuestionResponseProxy
                                 lReply.Success = False
                                 lReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 lReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(lcmdInsert)
-                                ' Exit For, unlike the Return used by the lookup and update paths,
-                                ' falls through to the Commit below. Rows written before the
-                                ' failing insert are kept, and the reply still reports the
-                                ' failure.
-                                Exit For
+                                ' Like the lookup and update paths, this returns before the Commit below, so
+                                ' rows written before the failing insert are rolled back.
+                                Return lReply
                             End Try
                         End If
                     Next
@@ -220,9 +222,8 @@ Public Class VisionObservationQuestionResponseProxy
                     lReply.Success = False
                     lReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     lReply.ErrorContext.AdditionalInformation = "Connection String : " & lcon.Connection.ConnectionString
+                    Return lReply
                 End Try
-                ' Commit runs even when the outer Catch has recorded an error, so whatever rows
-                ' succeeded before the exception are kept.
                 lTrans.Commit()
             End Using
         End Using
@@ -419,12 +420,12 @@ Public Class VisionObservationQuestionResponseProxy
         Return Await GetModelAsync(Of VisionObservationQuestionResponseModel)("VisionObservationQuestionResponse", _Params).ConfigureAwait(False)
     End Function
     Public Async Function GetVisionObservationQuestionResponseModelListByVisionObservationCategoryResponseAsync(VisionObservationCategoryResponse As System.Guid) As Task(Of ServerModelListReplyContext(Of VisionObservationQuestionResponseModel))
-        Dim _Params As String = String.Format("VisionObservationCategoryResponse={0}		", VisionObservationCategoryResponse)
+        Dim _Params As String = String.Format("VisionObservationCategoryResponse={0}", VisionObservationCategoryResponse)
         Return Await GetModelListAsync(Of VisionObservationQuestionResponseModel)("VisionObservationQuestionResponse/GetVisionObservationQuestionResponseModelListByVisionObservationCategoryResponse", _Params).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionObservationQuestionResponseModelListByVisionObservationQuestionAsync(VisionObservationQuestion As System.Guid) As Task(Of ServerModelListReplyContext(Of VisionObservationQuestionResponseModel))
-        Dim _Params As String = String.Format("VisionObservationQuestion={0}		", VisionObservationQuestion)
+        Dim _Params As String = String.Format("VisionObservationQuestion={0}", VisionObservationQuestion)
         Return Await GetModelListAsync(Of VisionObservationQuestionResponseModel)("VisionObservationQuestionResponse/GetVisionObservationQuestionResponseModelListByVisionObservationQuestion", _Params).ConfigureAwait(False)
     End Function
 
