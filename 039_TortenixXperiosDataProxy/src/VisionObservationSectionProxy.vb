@@ -79,7 +79,12 @@ Public Class VisionObservationSectionProxy
                 End If
                 Dim csql = VisionObservationSectionModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sql In csql
-                    LocalDatabase.ExecuteLocalSQL(sql, dtb.Connection)
+                    Dim createReply = LocalDatabase.ExecuteLocalSQL(sql, dtb.Connection)
+                    If Not createReply.Success Then
+                        rc.Success = False
+                        rc.ErrorContext = createReply.ErrorContext
+                        Return rc
+                    End If
                 Next
                 ' False tells the caller that the table was created or rebuilt just now and
                 ' holds no rows. True means the existing table already matches verNo.
@@ -187,7 +192,7 @@ Public Class VisionObservationSectionProxy
                                                 dbcmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             Else
                                                 dbcmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                                dbcmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                                dbcmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                             End If
                                             Await dbcmdUpdate.ExecuteNonQueryAsync
                                         Catch ex As Exception
@@ -210,7 +215,7 @@ Public Class VisionObservationSectionProxy
                                                 dbcmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 dbcmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             Else
-                                                dbcmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                                dbcmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                                 dbcmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                             End If
                                             Await dbcmdInsert.ExecuteNonQueryAsync
@@ -218,7 +223,7 @@ Public Class VisionObservationSectionProxy
                                             rc.Success = False
                                             rc.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             rc.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(dbcmdInsert)
-                                            Exit For
+                                            Return rc
                                         End Try
                                     End If
                                 Next
@@ -226,6 +231,7 @@ Public Class VisionObservationSectionProxy
                                 rc.Success = False
                                 rc.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 rc.ErrorContext.AdditionalInformation = "Connection String : " & dtb.Connection.ConnectionString
+                                Return rc
                             End Try
                             trn.Commit()
                         End Using
