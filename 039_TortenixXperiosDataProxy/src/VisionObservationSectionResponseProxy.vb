@@ -78,7 +78,12 @@ Public Class VisionObservationSectionResponseProxy
                 Dim createSQL = VisionObservationSectionResponseModel.GetCreateSQLite(UseMasterDatabase)
                 For Each stmt In createSQL
 
-                    LocalDatabase.ExecuteLocalSQL(stmt, dbc.Connection)
+                    Dim createTable = LocalDatabase.ExecuteLocalSQL(stmt, dbc.Connection)
+                    If Not createTable.Success Then
+                        rVal.Success = False
+                        rVal.ErrorContext = createTable.ErrorContext
+                        Return rVal
+                    End If
 
                 Next
                 ' Signals that the table was just created or rebuilt and holds no rows yet.
@@ -182,7 +187,7 @@ Public Class VisionObservationSectionResponseProxy
                                                 updateCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                                 ' The model's previous sync time is kept, so the row
                                                 ' still shows when it last matched the server.
-                                                updateCMD.Parameters.AddWithValue("@LastSyncDateTime", r.LastSyncDateTime)
+                                                updateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", r.LastSyncDateTime))
                                             End If
                                             Await updateCMD.ExecuteNonQueryAsync
                                         Catch ex As Exception
@@ -204,7 +209,7 @@ Public Class VisionObservationSectionResponseProxy
                                                 insertCMD.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
                                                 insertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                             Else
-                                                insertCMD.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                                insertCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                                 insertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", r.LastSyncDateTime))
                                             End If
                                             Await insertCMD.ExecuteNonQueryAsync
@@ -212,7 +217,7 @@ Public Class VisionObservationSectionResponseProxy
                                             rVal.Success = False
                                             rVal.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                             rVal.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCMD)
-                                            Exit For
+                                            Return rVal
                                         End Try
                                     End If
                                 Next
@@ -220,6 +225,7 @@ Public Class VisionObservationSectionResponseProxy
                                 rVal.Success = False
                                 rVal.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                                 rVal.ErrorContext.AdditionalInformation = "Connection String : " & dbc.Connection.ConnectionString
+                                Return rVal
                             End Try
                         End Using
                     End Using
@@ -428,12 +434,12 @@ Public Class VisionObservationSectionResponseProxy
     End Function
 
     Public Async Function GetVisionObservationSectionResponseModelListByVisionAssignmentItemAsync(VisionAssignmentItem As Guid) As Task(Of ServerModelListReplyContext(Of VisionObservationSectionResponseModel))
-        Dim predicate = $"VisionAssignmentItem={VisionAssignmentItem}" & vbTab & vbTab
+        Dim predicate = $"VisionAssignmentItem={VisionAssignmentItem}"
         Return Await (GetModelListAsync(Of VisionObservationSectionResponseModel)("VisionObservationSectionResponse/GetVisionObservationSectionResponseModelListByVisionAssignmentItem", predicate)).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionObservationSectionResponseModelListByVisionObservationSectionAsync(VisionObservationSection As Guid) As Task(Of ServerModelListReplyContext(Of VisionObservationSectionResponseModel))
-        Dim predicate = $"VisionObservationSection={VisionObservationSection}" & vbTab & vbTab
+        Dim predicate = $"VisionObservationSection={VisionObservationSection}"
         Return Await (GetModelListAsync(Of VisionObservationSectionResponseModel)("VisionObservationSectionResponse/GetVisionObservationSectionResponseModelListByVisionObservationSection", predicate)).ConfigureAwait(False)
     End Function
 
