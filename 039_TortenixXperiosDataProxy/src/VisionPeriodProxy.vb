@@ -76,7 +76,12 @@ Public Class VisionPeriodProxy
                 'Table does not exist, so do create table
                 Dim SQLs As List(Of String) = VisionPeriodModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sql In SQLs
-                    LocalDatabase.ExecuteLocalSQL(sql, cn.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql, cn.Connection)
+                    If CreateReply.Success = False Then
+                        reply.Success = False
+                        reply.ErrorContext = CreateReply.ErrorContext
+                        Return reply
+                    End If
                 Next
                 reply.ReplyObject = False
             End If
@@ -174,7 +179,7 @@ Public Class VisionPeriodProxy
                                     UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", record.LastSyncDateTime)
+                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", record.LastSyncDateTime))
                                 End If
                                 Await UpdateCommand.ExecuteNonQueryAsync
                             Catch ex As Exception
@@ -197,7 +202,7 @@ Public Class VisionPeriodProxy
                                     insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    insertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", record.LastSyncDateTime))
                                 End If
                                 Await insertCommand.ExecuteNonQueryAsync
@@ -205,9 +210,8 @@ Public Class VisionPeriodProxy
                                 reply.Success = False
                                 reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCommand)
-                                ' An insert failure only leaves the loop, so Commit below
-                                ' still runs and keeps the rows written before it.
-                                Exit For
+                                ' Returning before the commit rolls back the rows written earlier in this batch.
+                                Return reply
                             End Try
                         End If
                     Next
@@ -215,6 +219,7 @@ Public Class VisionPeriodProxy
                     reply.Success = False
                     reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     reply.ErrorContext.AdditionalInformation = "Connection String : " & cn.Connection.ConnectionString
+                    Return reply
                 End Try
                 t.Commit()
             End Using
