@@ -62,7 +62,12 @@ Partial Public Class VisionWorkflowItemProxy
 
         sqlCommands = VisionWorkflowItemModel.GetCreateSQLite(UseMasterDatabase)
         For Each sql As String In sqlCommands
-          LocalDatabase.ExecuteLocalSQL(sql, CN.Connection)
+          Dim _createReply = LocalDatabase.ExecuteLocalSQL(sql, CN.Connection)
+          If _createReply.Success = False Then
+            _returnValue.Success = False
+            _returnValue.ErrorContext = _createReply.ErrorContext
+            Return _returnValue
+          End If
         Next
 
         ' False tells the caller the table was just (re)created. True means it already existed at
@@ -199,7 +204,7 @@ CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum)
                 updateQuery.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
               Else
                 updateQuery.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                updateQuery.Parameters.AddWithValue("@LastSyncDateTime", _record.LastSyncDateTime)
+                updateQuery.Parameters.AddWithValue("@LastSyncDateTime", $"{_record.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
               End If
 
               Await updateQuery.ExecuteNonQueryAsync()
@@ -244,7 +249,7 @@ InsertRecord:
               _returnValue.Success = False
               _returnValue.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
               _returnValue.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertQuery)
-              Exit For
+              Return _returnValue
             End Try
 EndProc:
           Next
@@ -252,10 +257,10 @@ EndProc:
           _returnValue.Success = False
           _returnValue.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
           _returnValue.ErrorContext.AdditionalInformation = "Connection String : " & CN.Connection.ConnectionString
+          Return _returnValue
         End Try
-        ' An insert failure leaves the loop by Exit For and still reaches this Commit, so records
-        ' written before it are kept. A check or update failure returns earlier instead, and
-        ' disposing the uncommitted transaction rolls back every record of the call.
+        ' A check, update or insert failure returns before this Commit, and disposing
+        ' the uncommitted transaction rolls back every record of the call.
         SQLTransaction.Commit()
       End Using
     End Using
@@ -449,15 +454,15 @@ EndProc:
 
   End Function
   Public Async Function GetVisionWorkflowItemModelListByTortenixFormAsync(TortenixForm As Guid) As Task(Of ServerModelListReplyContext(Of VisionWorkflowItemModel))
-    Dim _urlObj As String = $"TortenixForm={TortenixForm}" & vbTab & vbTab
+    Dim _urlObj As String = $"TortenixForm={TortenixForm}"
     Return Await GetModelListAsync(Of VisionWorkflowItemModel)("VisionWorkflowItem/GetVisionWorkflowItemModelListByTortenixForm", _urlObj).ConfigureAwait(False)
   End Function
   Public Async Function GetVisionWorkflowItemModelListByVisionObservationAsync(VisionObservation As Guid) As Task(Of ServerModelListReplyContext(Of VisionWorkflowItemModel))
-    Dim _urlObj As String = $"VisionObservation={VisionObservation}" & vbTab & vbTab
+    Dim _urlObj As String = $"VisionObservation={VisionObservation}"
     Return Await GetModelListAsync(Of VisionWorkflowItemModel)("VisionWorkflowItem/GetVisionWorkflowItemModelListByVisionObservation", _urlObj).ConfigureAwait(False)
   End Function
   Public Async Function GetVisionWorkflowItemModelListByVisionWorkflowAsync(VisionWorkflow As Guid) As Task(Of ServerModelListReplyContext(Of VisionWorkflowItemModel))
-    Dim _urlObj As String = $"VisionWorkflow={VisionWorkflow}" & vbTab & vbTab
+    Dim _urlObj As String = $"VisionWorkflow={VisionWorkflow}"
     Return Await GetModelListAsync(Of VisionWorkflowItemModel)("VisionWorkflowItem/GetVisionWorkflowItemModelListByVisionWorkflow", _urlObj).ConfigureAwait(False)
   End Function
   Public Async Function UpdateVisionWorkflowItemModelAsync(VisionWorkflowItemModel As VisionWorkflowItemModel) As Task(Of ServerReplyContext)
