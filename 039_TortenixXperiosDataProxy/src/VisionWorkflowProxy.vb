@@ -59,7 +59,11 @@ Public Class VisionWorkflowProxy
 				End If
 				Dim sl = VisionWorkflowModel.GetCreateSQLite(Me.UseMasterDatabase)
 				For Each s In sl
-					LocalDatabase.ExecuteLocalSQL(s, dc.Connection)
+					Dim createReply = LocalDatabase.ExecuteLocalSQL(s, dc.Connection)
+					If createReply.Success = False Then
+						sor.Success = False : sor.ErrorContext = createReply.ErrorContext
+						Return sor
+					End If
 				Next
 				' False tells the caller the table was rebuilt instead of reused.
 				sor.ReplyObject = False
@@ -145,6 +149,7 @@ Public Class VisionWorkflowProxy
 							Catch ex As Exception
 								rContext.Success = False : rContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 								rContext.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(ucc)
+								Return rContext
 							End Try
 						Else
 							icc.Parameters.Clear()
@@ -163,13 +168,14 @@ Public Class VisionWorkflowProxy
 							Catch ex As Exception
 								rContext.Success = False : rContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 								rContext.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(icc)
-								Exit For
+								Return rContext
 							End Try
 						End If
 					Next
 				Catch ex As Exception
 					rContext.Success = False : rContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 					rContext.ErrorContext.AdditionalInformation = "Connection String : " & dc.Connection.ConnectionString
+					Return rContext
 				End Try
 				t.Commit()
 			End Using
