@@ -84,7 +84,12 @@ Public Class WardProxy
 
                 CreateSQL = WardModel.GetCreateSQLite(Me.UseMasterDatabase)
                 For Each CreateLine As String In CreateSQL
-                    LocalDatabase.ExecuteLocalSQL(CreateLine, SQLConnection.Connection)
+                    Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(CreateLine, SQLConnection.Connection)
+                    If Not CreateReply.Success Then
+                        Reply.Success = False
+                        Reply.ErrorContext = CreateReply.ErrorContext
+                        Return Reply
+                    End If
                 Next
 
                 ' False tells the caller that the table was recreated and that any rows cached
@@ -220,7 +225,7 @@ Public Class WardProxy
                                                 UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             Else
                                                 UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                                UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", Ward.LastSyncDateTime)
+                                                UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Ward.LastSyncDateTime))
                                             End If
 
                                             Await UpdateCommand.ExecuteNonQueryAsync
@@ -245,7 +250,7 @@ Public Class WardProxy
                                                 InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                                 InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                             Else
-                                                InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                                InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                                 InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Ward.LastSyncDateTime))
                                             End If
 
@@ -254,7 +259,7 @@ Public Class WardProxy
                                             Reply.Success = False
                                             Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                             Reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCommand)
-                                            Exit For
+                                            Return Reply
                                         End Try
 
                                     End If
@@ -263,6 +268,7 @@ Public Class WardProxy
                                 Reply.Success = False
                                 Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 Reply.ErrorContext.AdditionalInformation = "Connection String : " & SQLConnection.Connection.ConnectionString
+                                Return Reply
                             End Try
 
                             SQLTransaction.Commit()
@@ -511,7 +517,7 @@ Public Class WardProxy
     ''' <param name="LocalAuthority">Guid representing the LocalAuthority.</param>
     ''' <returns>A list of Ward Models.</returns>
     Public Async Function GetWardModelListByLocalAuthorityAsync(LocalAuthority As Guid) As Task(Of ServerModelListReplyContext(Of WardModel))
-        Dim Params As String = String.Format("LocalAuthority={0}" & vbTab & vbTab, LocalAuthority)
+        Dim Params As String = String.Format("LocalAuthority={0}", LocalAuthority)
         Return Await GetModelListAsync(Of WardModel)("Ward/GetWardModelListByLocalAuthority", Params).ConfigureAwait(False)
     End Function
 
