@@ -67,7 +67,12 @@ Partial Public Class WorkingTimeProxy
 
                 Dim lkSql As List(Of String) = WorkingTimeModel.GetCreateSQLite(UseMasterDatabase)
                 For Each sqlString As String In lkSql
-                    LocalDatabase.ExecuteLocalSQL(sqlString, Conn.Connection)
+                    Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sqlString, Conn.Connection)
+                    If Not createReply.Success Then
+                        sr.Success = False
+                        sr.ErrorContext = createReply.ErrorContext
+                        Return sr
+                    End If
                 Next
                 'Rebuild table
                 sr.ReplyObject = False
@@ -359,7 +364,7 @@ Partial Public Class WorkingTimeProxy
                                     sqlUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
                                     sqlUpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
-                                    sqlUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                                    sqlUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
 
                                 Await sqlUpdateCmd.ExecuteNonQueryAsync()
@@ -469,7 +474,7 @@ Partial Public Class WorkingTimeProxy
                                     SqlInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     SqlInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                 Else
-                                    SqlInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                    SqlInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DateTime.Now))
                                     SqlInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
                                 End If
 
@@ -479,7 +484,7 @@ Partial Public Class WorkingTimeProxy
                                 sr.Success = False
                                 sr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 sr.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SqlInsertCmd)
-                                Exit For
+                                Return sr
                             End Try
                         End If
                     Next
@@ -487,6 +492,7 @@ Partial Public Class WorkingTimeProxy
                     sr.Success = False
                     sr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     sr.ErrorContext.AdditionalInformation = $"Connection String : {Conn.Connection.ConnectionString}"
+                    Return sr
                 End Try
                 SqlTransaction.Commit()
             End Using
@@ -701,7 +707,7 @@ Partial Public Class WorkingTimeProxy
     End Function
 
     Public Async Function GetWorkingTimeModelListByContactIDAsync(ContactID As Guid) As Task(Of ServerModelListReplyContext(Of WorkingTimeModel))
-        Dim dtParams As String = $"ContactID={ContactID}" & vbTab & vbTab
+        Dim dtParams As String = $"ContactID={ContactID}"
 
         Dim SR As ServerModelListReplyContext(Of WorkingTimeModel) = Await GetModelListAsync(Of WorkingTimeModel)("WorkingTime/GetWorkingTimeModelListByContactID", dtParams).ConfigureAwait(False)
         Return SR
