@@ -10,8 +10,9 @@ Public Class CalculationManagerProxy
 
 
     ''' <summary>
-    ''' Posts Body as JSON to URL and deserializes a successful reply as T. Only thrown exceptions
-    ''' are retried; a non-success status code is reported at once, with no further attempt.
+    ''' Posts Body as JSON to URL and deserializes a successful reply as T. Only exceptions in
+    ''' sending are retried; a non-success status code or an unreadable successful reply is
+    ''' reported at once, with no further attempt.
     ''' </summary>
     Private Async Function HttpClientCalculationActionAsync(Of T)(URL As String, Body As Object) As Task(Of ServerObjectReplyContext(Of T))
         Dim Out As ServerObjectReplyContext(Of T) = New ServerObjectReplyContext(Of T)()
@@ -34,11 +35,14 @@ SendRequests:
 
                 Using response As HttpResponseMessage = Await (Await GetHttpClient()).SendAsync(RequestEntity).ConfigureAwait(False)
                     If response.IsSuccessStatusCode Then
-                        Using contentStream = Await response.Content.ReadAsStreamAsync().ConfigureAwait(False)
-                            ' A JSON error here falls to the general Catch below and is retried
-                            ' like a network failure.
-                            Out.ReplyObject = Await JsonSerializer.DeserializeAsync(Of T)(contentStream, BaseProxy.JsonSerializerOptions).ConfigureAwait(False)
-                        End Using
+                        Try
+                            Using contentStream = Await response.Content.ReadAsStreamAsync().ConfigureAwait(False)
+                                Out.ReplyObject = Await JsonSerializer.DeserializeAsync(Of T)(contentStream, BaseProxy.JsonSerializerOptions).ConfigureAwait(False)
+                            End Using
+                        Catch ex As Exception
+                            ' The server has already accepted the POST, so it is not sent again.
+                            Out.SetFatalError(URL, ex, URL, "")
+                        End Try
                     Else
                         Out.Success = False
                         Dim s As String = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
