@@ -96,8 +96,8 @@ Partial Public MustInherit Class BaseProxy
     End Function
 
     ''' <summary>
-    ''' POSTs Body as JSON. Both 403 responses and exceptions lead to another attempt, up to
-    ''' five.
+    ''' POSTs Body as JSON. Both 403 responses and exceptions in sending lead to another attempt,
+    ''' up to five.
     ''' </summary>
     Protected Friend Async Function GetObjectAsync(Of T)(Api As String, query As String, Body As Object) As Task(Of ServerObjectReplyContext(Of T))
 
@@ -141,8 +141,13 @@ Partial Public MustInherit Class BaseProxy
 
                         If response.IsSuccessStatusCode Then
 
-                            Dim s As String = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
-                            reply = JsonConvert.DeserializeObject(Of ServerObjectReplyContext(Of T))(s)
+                            Try
+                                Dim s As String = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
+                                reply = JsonConvert.DeserializeObject(Of ServerObjectReplyContext(Of T))(s)
+                            Catch ex As Exception
+                                ' The server has already accepted the POST, so it is not sent again.
+                                reply.SetError("GetObjectAsync", ex, Api, url)
+                            End Try
                             Return reply
 
                         Else
