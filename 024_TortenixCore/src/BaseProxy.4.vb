@@ -27,8 +27,9 @@ Partial Public MustInherit Class BaseProxy
         End If
 
         Dim pass = 0
-        ' Every HTTP error and every exception leads to another pass, so a failing call is sent
-        ' five times and the result holds the last failure. Only a success ends the loop early.
+        ' Every HTTP error and every exception in sending leads to another pass, so a failing call
+        ' is sent five times and the result holds the last failure. Only a success ends the loop
+        ' early.
         Do While pass < 5
             pass += 1
             'BUILD URL 
@@ -55,9 +56,14 @@ Partial Public MustInherit Class BaseProxy
                     'SEND 
                     Using httpResponse As HttpResponseMessage = Await (Await GetHttpClient()).SendAsync(msg).ConfigureAwait(False)
                         If httpResponse.IsSuccessStatusCode Then
-                            Dim responseBody As String = Await httpResponse.Content.ReadAsStringAsync.ConfigureAwait(False)
-                            'DECODE
-                            result = JsonConvert.DeserializeObject(Of ServerObjectListReplyContext(Of T))(responseBody)
+                            Try
+                                Dim responseBody As String = Await httpResponse.Content.ReadAsStringAsync.ConfigureAwait(False)
+                                'DECODE
+                                result = JsonConvert.DeserializeObject(Of ServerObjectListReplyContext(Of T))(responseBody)
+                            Catch ex As Exception
+                                ' The server has already accepted the POST, so it is not sent again.
+                                result.SetError("GetObjectListAsync", ex, Api, url)
+                            End Try
                             Exit Do
                         Else
                             result.Success = False
