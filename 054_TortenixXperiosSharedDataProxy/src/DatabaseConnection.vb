@@ -73,13 +73,14 @@ Public Class DatabaseConnection : Implements IDisposable
 
     ' A null ToDate means today's local date with the time dropped.
     Dim _toDate As Date = If(ToDate, Date.Now.Date)
-    ' A ToDate earlier than FromDate gives 0; adding a negative span to Date.MinValue would
-    ' otherwise throw.
+    ' A ToDate earlier than FromDate gives 0.
     If _toDate < FromDate Then Return 0
 
-    '** difference will always be < 12 months away!
-    Dim _diff As Date? = Date.MinValue + (_toDate - FromDate)
-    Dim _yearMonths As Integer = (_diff.Value.Year * 12) + _diff.Value.Month
+    ' Counts the whole calendar months from the start date to the end date. For example,
+    ' 15 Jan to 20 Mar is 2 months, and 1 Feb to 1 Mar is 1 month.
+    Dim _fromDate As Date = FromDate.Value
+    Dim _yearMonths As Integer = (_toDate.Year - _fromDate.Year) * 12 + (_toDate.Month - _fromDate.Month)
+    If _toDate.Day < _fromDate.Day Then _yearMonths -= 1
     Return _yearMonths
   End Function
 
