@@ -57,7 +57,7 @@ Public Class ConnectionManagerProxy
         Try
             ' This client has no BaseAddress, so APIConnector must yield an absolute URI or
             ' SendAsync throws.
-            Dim oHttpClient As New HttpClient
+            Using oHttpClient As New HttpClient
 
 
             sRequestURL = APIConnector($"ConnectionManager/RefreshAPICache{sParams}")
@@ -78,6 +78,7 @@ Public Class ConnectionManagerProxy
                 srcRefresh.ResultInformation = JsonConvert.SerializeObject(data, Formatting.Indented)
 
             End If
+            End Using
 
         Catch ex As Exception
             srcRefresh.SetFatalError("RefreshAPICache", ex, "RefreshAPICache", sRequestURL)
@@ -93,8 +94,8 @@ Public Class ConnectionManagerProxy
         Dim rplyMaintenanceMode As New ServerReplyContext
 
         ' The format keeps milliseconds but carries no offset, so the date's Kind is not sent.
-        ' The ":" in a custom format is the current culture's time separator.
-        Dim sParams As String = $"?MaintenanceDateTime={MaintenanceDateTime:yyyy-MM-dd HH:mm:ss.fff}"
+        ' The ":" takes the invariant culture's time separator.
+        Dim sParams As String = String.Format(System.Globalization.CultureInfo.InvariantCulture, "?MaintenanceDateTime={0:yyyy-MM-dd HH:mm:ss.fff}", MaintenanceDateTime)
 
         Dim sRequestURL As String = ""
         Try
