@@ -31,7 +31,7 @@ Public Class AzureBlobManagerProxy
     Public Async Function SaveByteArrayAsync(ByVal AzureStoreAccount As AzureStoreAccountEnum, ByVal ContainerName As String, ByVal FolderName As String, ByVal BlobName As String, ByVal DataByteArray As Byte(), ByVal ContentType As String, ByVal BlobCreateOption As BlobCreateOptionEnum) As Task(Of ServerReplyContext)
         ' In VB, CStr on an enum gives its numeric value, not its name, so the server receives
         ' the account and create option as numbers.
-        Dim RequestUrl As String = $"AzureStoreAccount={CStr(AzureStoreAccount)}&ContainerName={ContainerName}&FolderName={FolderName}&BlobName={BlobName}&ContentType={ContentType}&BlobCreateOption={CStr(BlobCreateOption)}"
+        Dim RequestUrl As String = $"AzureStoreAccount={CStr(AzureStoreAccount)}&ContainerName={Uri.EscapeDataString(If(ContainerName, ""))}&FolderName={Uri.EscapeDataString(If(FolderName, ""))}&BlobName={Uri.EscapeDataString(If(BlobName, ""))}&ContentType={Uri.EscapeDataString(If(ContentType, ""))}&BlobCreateOption={CStr(BlobCreateOption)}"
 
         Return Await PostObjectAsync("AzureBlobManager/SaveByteArray", RequestUrl, DataByteArray)
     End Function
@@ -39,14 +39,14 @@ Public Class AzureBlobManagerProxy
 
     Public Async Function ListTortenixContainerAsync(ByVal AzureStoreAccount As AzureStoreAccountEnum, ByVal ContainerName As String, Optional ByVal FolderName As String = "") As Task(Of ServerObjectListReplyContext(Of String))
         ' CInt sends the same numeric form that CStr gives in the other methods.
-        Dim RequestUrl As String = $"&AzureStoreAccount={CInt(AzureStoreAccount)}&ContainerName={ContainerName}&FolderName={FolderName}"
+        Dim RequestUrl As String = $"&AzureStoreAccount={CInt(AzureStoreAccount)}&ContainerName={Uri.EscapeDataString(If(ContainerName, ""))}&FolderName={Uri.EscapeDataString(If(FolderName, ""))}"
 
         Return Await GetObjectListAsync(Of String)("AzureBlobManager/ListTortenixContainer", RequestUrl)
     End Function
 
 
     Public Async Function ListTortenixContainerURIAsync(ByVal AzureStoreAccount As AzureStoreAccountEnum, ByVal ContainerName As String, Optional ByVal FolderName As String = "") As Task(Of ServerObjectListReplyContext(Of String))
-        Dim RequestUrl As String = $"&AzureStoreAccount={CInt(AzureStoreAccount)}&ContainerName={ContainerName}&FolderName={FolderName}"
+        Dim RequestUrl As String = $"&AzureStoreAccount={CInt(AzureStoreAccount)}&ContainerName={Uri.EscapeDataString(If(ContainerName, ""))}&FolderName={Uri.EscapeDataString(If(FolderName, ""))}"
 
         Return Await GetObjectListAsync(Of String)("AzureBlobManager/ListTortenixContainerURI", RequestUrl)
     End Function
@@ -57,7 +57,7 @@ Public Class AzureBlobManagerProxy
     ''' gives none.
     ''' </summary>
     Public Async Function GetContainerSecureURIAsync(ByVal AzureStoreAccount As AzureStoreAccountEnum, ByVal ContainerName As String, ByVal FolderName As String, ByVal BlobName As String, Optional ByVal LivePeriod As Integer = 60) As Task(Of ServerURIReplyContext)
-        Dim RequestUrl As String = $"&AzureStoreAccount={CInt(AzureStoreAccount)}&ContainerName={ContainerName}&FolderName={FolderName}&BlobName={BlobName}&LivePeriod={LivePeriod}"
+        Dim RequestUrl As String = $"&AzureStoreAccount={CInt(AzureStoreAccount)}&ContainerName={Uri.EscapeDataString(If(ContainerName, ""))}&FolderName={Uri.EscapeDataString(If(FolderName, ""))}&BlobName={Uri.EscapeDataString(If(BlobName, ""))}&LivePeriod={LivePeriod}"
 
         Return Await GetSecureURIAsync("GetContainerSecureURI", RequestUrl)
     End Function
@@ -68,7 +68,7 @@ Public Class AzureBlobManagerProxy
     End Function
 
     Public Async Function DeleteBlobAsync(ByVal AzureStoreAccount As AzureStoreAccountEnum, ByVal ContainerName As String, ByVal FolderName As String, ByVal BlobName As String) As Task(Of ServerReplyContext)
-        Dim RequestUrl As String = $"AzureStoreAccount={CStr(AzureStoreAccount)}&ContainerName={ContainerName}&FolderName={FolderName}&BlobName={BlobName}"
+        Dim RequestUrl As String = $"AzureStoreAccount={CStr(AzureStoreAccount)}&ContainerName={Uri.EscapeDataString(If(ContainerName, ""))}&FolderName={Uri.EscapeDataString(If(FolderName, ""))}&BlobName={Uri.EscapeDataString(If(BlobName, ""))}"
 
         Return Await ExecuteAsync("AzureBlobManager/DeleteBlob", RequestUrl)
     End Function
@@ -206,18 +206,21 @@ Public Class AzureBlobManagerProxy
 
     Public Async Function SaveFileToBlobAsync(ByVal AzureStoreAccount As AzureStoreAccountEnum, ByVal FileName As String, ByVal ContainerName As String, ByVal FolderName As String, ByVal BlobName As String, ByVal BlobCreateOption As BlobCreateOptionEnum) As Task(Of ServerReplyContext)
         Dim ReplyContext As New ServerReplyContext
+        Dim Buffer() As Byte
         Try
             'Get file data
-            Dim fs As New FileStream(FileName, FileMode.Open, FileAccess.Read)
-            Dim br As New BinaryReader(fs)
+            Using fs As New FileStream(FileName, FileMode.Open, FileAccess.Read)
+            Using br As New BinaryReader(fs)
             Dim fileInfo As New FileInfo(FileName)
             Dim lngLen As Long = fileInfo.Length
             ' The whole file is held in memory. CInt throws OverflowException for files over
             ' Int32.MaxValue bytes, and the Catch below reports it as an error.
-            Dim Buffer() As Byte = br.ReadBytes(CInt(lngLen))
+            Buffer = br.ReadBytes(CInt(lngLen))
             fs.Close()
             fs.Dispose()
             br.Close()
+            End Using
+            End Using
 
             ' The content type comes from the file extension alone, not from the file's
             ' contents.
@@ -235,14 +238,14 @@ Public Class AzureBlobManagerProxy
                                         ByVal ContainerName As String, ByVal FolderName As String,
                                         ByVal BlobName As String, ByVal ContentType As String,
                                         ByVal BlobCreateOption As BlobCreateOptionEnum) As Task(Of ServerReplyContext)
-        Dim RequestUrl As String = $"AzureStoreAccount={CStr(AzureStoreAccount)}&ContainerName={ContainerName}&FolderName={FolderName}&BlobName={BlobName}&ContentType={ContentType}&BlobCreateOption={CStr(BlobCreateOption)}"
+        Dim RequestUrl As String = $"AzureStoreAccount={CStr(AzureStoreAccount)}&ContainerName={Uri.EscapeDataString(If(ContainerName, ""))}&FolderName={Uri.EscapeDataString(If(FolderName, ""))}&BlobName={Uri.EscapeDataString(If(BlobName, ""))}&ContentType={Uri.EscapeDataString(If(ContentType, ""))}&BlobCreateOption={CStr(BlobCreateOption)}"
 
         ' The text is sent as the request body; only the naming arguments go in the query.
         Return Await PostObjectAsync("AzureBlobManager/SaveText", RequestUrl, Text)
     End Function
 
     Public Async Function ReadTextAsync(ByVal AzureStoreAccount As AzureStoreAccountEnum, ByVal ContainerName As String, ByVal FolderName As String, ByVal BlobName As String) As Task(Of ServerObjectReplyContext(Of String))
-        Dim RequestUrl As String = $"AzureStoreAccount={CStr(AzureStoreAccount)}&ContainerName={ContainerName}&FolderName={FolderName}&BlobName={BlobName}"
+        Dim RequestUrl As String = $"AzureStoreAccount={CStr(AzureStoreAccount)}&ContainerName={Uri.EscapeDataString(If(ContainerName, ""))}&FolderName={Uri.EscapeDataString(If(FolderName, ""))}&BlobName={Uri.EscapeDataString(If(BlobName, ""))}"
         Return Await GetObjectAsync(Of String)("AzureBlobManager/ReadText", RequestUrl)
     End Function
 
@@ -251,7 +254,7 @@ Public Class AzureBlobManagerProxy
     End Function
 
     Public Async Function ReadByteArrayAsync(ByVal AzureStoreAccount As AzureStoreAccountEnum, ByVal ContainerName As String, ByVal FolderName As String, ByVal BlobName As String) As Task(Of ServerObjectReplyContext(Of Byte()))
-        Dim RequestUrl As String = $"AzureStoreAccount={CStr(AzureStoreAccount)}&ContainerName={ContainerName}&FolderName={FolderName}&BlobName={BlobName}"
+        Dim RequestUrl As String = $"AzureStoreAccount={CStr(AzureStoreAccount)}&ContainerName={Uri.EscapeDataString(If(ContainerName, ""))}&FolderName={Uri.EscapeDataString(If(FolderName, ""))}&BlobName={Uri.EscapeDataString(If(BlobName, ""))}"
         Return Await GetObjectAsync(Of Byte())("AzureBlobManager/ReadByteArray", RequestUrl)
     End Function
 
