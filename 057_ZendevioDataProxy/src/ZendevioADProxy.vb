@@ -141,12 +141,12 @@ Public Class ZendevioADProxy
     ''' <param name="ZendevioContactModel">User Zendevio data</param>
     ''' <param name="WebPortalAddress">Web portal address of the customer</param>
     Public Async Function CreateUserAsync(ByVal ZendevioContactModel As ZendevioContactModel, ByVal WebPortalAddress As String) As Task(Of ServerModelReplyContext(Of ZendevioContactModel))
-        Dim ParmList As String = $"WebPortalAddress={WebPortalAddress}"
+        Dim ParmList As String = $"WebPortalAddress={Uri.EscapeDataString(If(WebPortalAddress, ""))}"
         Return Await PostAndGetModelAsync(Of ZendevioContactModel, ZendevioContactModel)("ZendevioAD/CreateUser", ParmList, ZendevioContactModel).ConfigureAwait(False)
     End Function 'CreateUserAsync
     Public Async Function UpdateUserSignInAsync(ByVal ZendevioID As Guid, ByVal EmailSignIn As String) As Task(Of ServerReplyContext) _
      Implements IZendevioADProxy.UpdateUserSignInAsync
-        Dim ParmList As String = $"ZendevioID={ZendevioID.ToString}&EmailSignIn={EmailSignIn}"
+        Dim ParmList As String = $"ZendevioID={ZendevioID.ToString}&EmailSignIn={Uri.EscapeDataString(If(EmailSignIn, ""))}"
         Return Await PostAsync("ZendevioAD/UpdateUserSignIn", ParmList).ConfigureAwait(False)
     End Function 'UpdateUserSignInAsync
     Public Async Function UpdateUserThumbnailAsync(ByVal ZendevioID As Guid, ByVal Thumbnail As Byte()) As Task(Of ServerReplyContext) _
@@ -183,12 +183,12 @@ Public Class ZendevioADProxy
     Public Async Function SearchUsersAsync(ByVal FilterValue As String, ByVal ZendevioContactRead As ZendevioContactReadEnum, ByVal PageSize As Integer, ByVal PageNo As Integer) As Task(Of ServerModelListReplyContext(Of ZendevioContactModel)) _
      Implements IZendevioADProxy.SearchUsersAsync
         ' The paging values are passed through as given, with no range checks here.
-        Dim ParmList As String = $"FilterValue={FilterValue}&ZendevioContactRead={ZendevioContactRead}&PageSize={PageSize}&PageNo={PageNo}"
+        Dim ParmList As String = $"FilterValue={Uri.EscapeDataString(If(FilterValue, ""))}&ZendevioContactRead={ZendevioContactRead}&PageSize={PageSize}&PageNo={PageNo}"
         Return Await GetListAsync(Of ZendevioContactModel)("ZendevioAD/SearchUsers", ParmList).ConfigureAwait(False)
     End Function 'SearchUsersAsync
     Public Async Function GetUserBySignInAsync(ByVal SignIn As String, ByVal ZendevioContactRead As ZendevioContactReadEnum) As Task(Of ServerModelListReplyContext(Of ZendevioContactModel)) _
      Implements IZendevioADProxy.GetUserBySignInAsync
-        Dim ParmList As String = $"SignIn={SignIn}&ZendevioContactRead={ZendevioContactRead}"
+        Dim ParmList As String = $"SignIn={Uri.EscapeDataString(If(SignIn, ""))}&ZendevioContactRead={ZendevioContactRead}"
         Return Await GetListAsync(Of ZendevioContactModel)("ZendevioAD/GetUserBySignIn", ParmList).ConfigureAwait(False)
     End Function 'GetUserBySignInAsync
     Public Async Function GetZendevioContactByZendevioNameAsync(ByVal ZendevioName As String) As Task(Of ServerModelListReplyContext(Of ZendevioContactModel)) _
