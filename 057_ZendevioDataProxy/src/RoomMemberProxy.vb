@@ -78,7 +78,7 @@ Public Class RoomMemberProxy
     End Function
 
     Public Async Function GetRoomMemberByConnectionIDAsync(ConnectionID As String) As Task(Of ServerModelListReplyContext(Of RoomMemberModel))
-        Dim parmsUrl As String = $"ConnectionID={ConnectionID}"
+        Dim parmsUrl As String = $"ConnectionID={Uri.EscapeDataString(If(ConnectionID, ""))}"
         Return Await GetListAsync(Of RoomMemberModel)("RoomMember/GetRoomMemberByConnectionID", parmsUrl).ConfigureAwait(False)
     End Function
 
