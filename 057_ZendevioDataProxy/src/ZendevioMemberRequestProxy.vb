@@ -33,7 +33,7 @@ Public Class ZendevioMemberRequestProxy
 	Public Async Function GetZendevioMemberRequestByZendevioGroupRequestStatusAsync(ZendevioGroup As Guid, RequestStatus As String) As Task(Of ServerModelListReplyContext(Of ZendevioMemberRequestModel))
 		Dim _Parameters As String
 
-		_Parameters = $"ZendevioGroup={ZendevioGroup}&RequestStatus={RequestStatus}"
+		_Parameters = $"ZendevioGroup={ZendevioGroup}&RequestStatus={Uri.EscapeDataString(If(RequestStatus, ""))}"
 		Return Await GetListAsync(Of ZendevioMemberRequestModel)("ZendevioMemberRequest/GetZendevioMemberRequestByZendevioGroupRequestStatus", _Parameters).ConfigureAwait(False)
 
 	End Function
