@@ -24,7 +24,7 @@ Public Class ZendevioContactProxy
     End Function
 
     Public Async Function GetZendevioContactByZendevioNameAsync(ByVal ZendevioName As String) As Task(Of ServerModelListReplyContext(Of ZendevioContactModel))
-        Dim Parameters As String = $"ZendevioName={ZendevioName}"
+        Dim Parameters As String = $"ZendevioName={Uri.EscapeDataString(If(ZendevioName, ""))}"
         Dim ReplyContext As ServerModelListReplyContext(Of ZendevioContactModel) = Await Me.GetListAsync(Of ZendevioContactModel)("ZendevioContact/GetZendevioContactByZendevioName", Parameters).ConfigureAwait(False)
         Return ReplyContext
     End Function
@@ -60,7 +60,7 @@ Public Class ZendevioContactProxy
 
 
     Public Async Function GetZendevioContactByStartZendevioNameAsync(ByVal ZendevioName As String) As Task(Of ServerModelListReplyContext(Of ZendevioContactModel))
-        Dim Parameters As String = $"ZendevioName={ZendevioName}"
+        Dim Parameters As String = $"ZendevioName={Uri.EscapeDataString(If(ZendevioName, ""))}"
         Dim ReplyContext As ServerModelListReplyContext(Of ZendevioContactModel) = Await Me.GetListAsync(Of ZendevioContactModel)("ZendevioContact/GetZendevioContactByStartZendevioName", Parameters).ConfigureAwait(False)
         Return ReplyContext
     End Function
