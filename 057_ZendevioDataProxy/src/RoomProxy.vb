@@ -50,7 +50,7 @@ Public Class RoomProxy
     End Function
 
     Public Async Function GetRoomByRoomNameAsync(RoomName As String) As Task(Of ServerModelListReplyContext(Of RoomModel))
-        Dim parmsUrl As String = $"RoomName={RoomName}"
+        Dim parmsUrl As String = $"RoomName={Uri.EscapeDataString(If(RoomName, ""))}"
         Return Await GetListAsync(Of RoomModel)("Room/GetRoomByRoomName", parmsUrl).ConfigureAwait(False)
     End Function
 
