@@ -21,7 +21,7 @@ Public Class ZendevioGroupProxy
 
     Public Async Function SelectByGroupNameAsync(ByVal Name As String, ByVal Offset As Integer, ByVal Take As Integer) As Task(Of ServerModelListReplyContext(Of ZendevioGroup_SelectByGroupNameModel))
 
-        Dim _ParameterString As String = $"Name={Name}&Offset={Offset}&Take={Take}"
+        Dim _ParameterString As String = $"Name={Uri.EscapeDataString(If(Name, ""))}&Offset={Offset}&Take={Take}"
 
         Return Await MyBase.GetListAsync(Of ZendevioGroup_SelectByGroupNameModel)("ZendevioGroup/SelectByGroupName", _ParameterString).ConfigureAwait(False)
 
@@ -38,7 +38,7 @@ Public Class ZendevioGroupProxy
 
         Else
 
-            Dim _ParameterString As String = $"LoggedInZendevioID={LoggedInZendevioID}&GroupName={GroupName}&Take={Take}&Offset={Offset}"
+            Dim _ParameterString As String = $"LoggedInZendevioID={LoggedInZendevioID}&GroupName={Uri.EscapeDataString(If(GroupName, ""))}&Take={Take}&Offset={Offset}"
 
             _ServerModelReplyContext = Await MyBase.GetListAsync(Of ZendevioGroupModel)("ZendevioGroup/GetZendevioGroupSelectGroupExtended", _ParameterString).ConfigureAwait(False)
 
@@ -76,7 +76,7 @@ Public Class ZendevioGroupProxy
 
     Public Async Function GetZendevioGroupByGroupNameAsync(ByVal GroupName As String) As Task(Of ServerModelListReplyContext(Of ZendevioGroupModel))
 
-        Dim _ParameterString As String = $"GroupName={GroupName}"
+        Dim _ParameterString As String = $"GroupName={Uri.EscapeDataString(If(GroupName, ""))}"
 
         Return Await MyBase.GetListAsync(Of ZendevioGroupModel)("ZendevioGroup/GetZendevioGroupByGroupName", _ParameterString).ConfigureAwait(False)
 
