@@ -143,7 +143,7 @@ Public Class ZendevioMemberInviteProxy
 		' -- Setup the query string section
 		Dim QueryString As String = String.Format("ZendevioID={0}&InviteStatus={1}",
 												  ZendevioID,
-												  InviteStatus)
+												  Uri.EscapeDataString(If(InviteStatus, "")))
 
 		' -- Run the query
 		Return Await GetListAsync(Of ZendevioMemberInviteModel)("ZendevioMemberInvite/GetZendevioMemberInviteByZendevioIDInviteStatus", QueryString).ConfigureAwait(False)
