@@ -25,7 +25,7 @@ Public Class ApplicationProxy
   Public Async Function CheckForDuplicateApplicationAsync(ContactID As Guid, PupilID As Guid, ActivityID As Guid, PupilFirstName As String, PupilLastName As String, ServiceCategory As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of Application_CheckForDuplicateApplicationModel))
     ' Parameters are joined into one query string in this fixed order, with the names the endpoint
     ' reads.
-    Dim ContextPara = String.Format("ContactID={0}&PupilID={1}&ActivityID={2}&PupilFirstName={3}&PupilLastName={4}&ServiceCategory={5}", ContactID, PupilID, ActivityID, PupilFirstName, PupilLastName, ServiceCategory)
+    Dim ContextPara = String.Format("ContactID={0}&PupilID={1}&ActivityID={2}&PupilFirstName={3}&PupilLastName={4}&ServiceCategory={5}", ContactID, PupilID, ActivityID, Uri.EscapeDataString(If(PupilFirstName, "")), Uri.EscapeDataString(If(PupilLastName, "")), ServiceCategory)
 
     Return Await GetListAsync(Of Application_CheckForDuplicateApplicationModel)(String.Format("Application/{0}", "CheckForDuplicateApplicationAsync"), ContextPara, UseMaster).ConfigureAwait(False)
   End Function
