@@ -14,7 +14,7 @@ Inherits TortenixBaseProxy
             ' The mask is written as a decimal integer; for example, code "A1" with mask 3 gives
             ' "AuditionCode=A1&AuditionDependantsMask=3".
             Dim spcQueryString As String = String.Format("AuditionCode={0}&AuditionDependantsMask={1}", _
-            AuditionCode, AuditionDependantsMask)
+            Uri.EscapeDataString(If(AuditionCode, "")), AuditionDependantsMask)
             Return Await GetListAsync(Of AuditionModel)("Audition/GetAuditionByAuditionCodeAsync",spcQueryString, UseMaster).ConfigureAwait(False)
         End Function
 
