@@ -10,24 +10,22 @@ Public Class AzureBlobManagerProxy
 
     'text
     Public Async Function SavePrivateTextAsync(Text As String, FolderName As String, BlobName As String, Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
-        ' Values are placed into the string as-is. A Text, folder or blob name containing & or
-        ' = would be read as extra parameters.
-        Dim ParamString As String = String.Format("&Text={0}&FolderName={1}&BlobName={2}", Text, FolderName, BlobName)
+        Dim ParamString As String = String.Format("&Text={0}&FolderName={1}&BlobName={2}", Uri.EscapeDataString(If(Text, "")), Uri.EscapeDataString(If(FolderName, "")), Uri.EscapeDataString(If(BlobName, "")))
         Return Await PostAsync("AzureBlobManager/SavePrivateText", ParamString, UseMaster)
     End Function
 
     Public Async Function SavePublicTextAsync(Text As String, FolderName As String, BlobName As String, Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
-        Dim ParamString As String = String.Format("&Text={0}&FolderName={1}&BlobName={2}", Text, FolderName, BlobName)
+        Dim ParamString As String = String.Format("&Text={0}&FolderName={1}&BlobName={2}", Uri.EscapeDataString(If(Text, "")), Uri.EscapeDataString(If(FolderName, "")), Uri.EscapeDataString(If(BlobName, "")))
         Return Await PostAsync("AzureBlobManager/SavePublicText", ParamString, UseMaster)
     End Function
 
     Public Async Function ReadPrivateTextAsync(FolderName As String, BlobName As String, Optional UseMaster As Boolean = False) As Task(Of ServerObjectReplyContext(Of String))
-        Dim ParamString As String = String.Format("&FolderName={0}&BlobName={1}", FolderName, BlobName)
+        Dim ParamString As String = String.Format("&FolderName={0}&BlobName={1}", Uri.EscapeDataString(If(FolderName, "")), Uri.EscapeDataString(If(BlobName, "")))
         Return Await GetObjectAsync(Of String)("AzureBlobManager/ReadPrivateText", ParamString, UseMaster)
     End Function
 
     Public Async Function ReadPublicTextAsync(FolderName As String, BlobName As String, Optional UseMaster As Boolean = False) As Task(Of ServerObjectReplyContext(Of String))
-        Dim ParamString As String = String.Format("&FolderName={0}&BlobName={1}", FolderName, BlobName)
+        Dim ParamString As String = String.Format("&FolderName={0}&BlobName={1}", Uri.EscapeDataString(If(FolderName, "")), Uri.EscapeDataString(If(BlobName, "")))
         Return Await GetObjectAsync(Of String)("AzureBlobManager/ReadPublicText", ParamString, UseMaster)
     End Function
 
@@ -52,7 +50,7 @@ Public Class AzureBlobManagerProxy
         ' In VB, CStr on an enum yields its numeric value, so this sends the same number that
         ' CInt sends in the listing and URI calls.
         Dim ParamString As String = String.Format("AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}",
-                                                  CStr(AzureStoreAccount), ContainerName, FolderName, BlobName)
+                                                  CStr(AzureStoreAccount), Uri.EscapeDataString(If(ContainerName, "")), Uri.EscapeDataString(If(FolderName, "")), Uri.EscapeDataString(If(BlobName, "")))
         ' Byte reads always pass False for UseMaster. No overload lets the caller choose.
         Return Await GetObjectAsync(Of Byte())("AzureBlobManager/ReadByteArrayAsync", ParamString, False)
     End Function
@@ -82,7 +80,7 @@ Public Class AzureBlobManagerProxy
 
         ' BlobCreateOption is sent as its numeric value, like the storage account.
         Dim ParamString As String = String.Format("AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}&ContentType={4}&BlobCreateOption={5}",
-                                                  CStr(AzureStoreAccount), ContainerName, FolderName, BlobName, ContentType, CStr(BlobCreateOption))
+                                                  CStr(AzureStoreAccount), Uri.EscapeDataString(If(ContainerName, "")), Uri.EscapeDataString(If(FolderName, "")), Uri.EscapeDataString(If(BlobName, "")), Uri.EscapeDataString(If(ContentType, "")), CStr(BlobCreateOption))
 
         ' The byte array travels as the request object, separate from the parameter string.
         ' ContentType only describes it to the server.
@@ -95,7 +93,7 @@ Public Class AzureBlobManagerProxy
         ' Listing is always sent with UseMaster set to True. No overload lets the caller
         ' choose.
         Dim UseMaster As Boolean = True
-        Dim FolderPath As String = String.Format("&AzureStoreAccount={0}&ContainerName={1}&FolderName={2}", CInt(AzureStoreAccount), ContainerName, FolderName)
+        Dim FolderPath As String = String.Format("&AzureStoreAccount={0}&ContainerName={1}&FolderName={2}", CInt(AzureStoreAccount), Uri.EscapeDataString(If(ContainerName, "")), Uri.EscapeDataString(If(FolderName, "")))
         Return Await GetObjectListAsync(Of String)("AzureBlobManager/ListContainerFolderAsync", FolderPath, UseMaster)
     End Function
 
@@ -108,7 +106,7 @@ Public Class AzureBlobManagerProxy
 
         ' LivePeriod sets how long the returned link stays usable. It defaults to 60 and is
         ' passed through unchanged.
-        Dim ParamString = String.Format("&AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}&LivePeriod={4}", CInt(AzureStoreAccount), ContainerName, FolderName, BlobName, LivePeriod)
+        Dim ParamString = String.Format("&AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}&LivePeriod={4}", CInt(AzureStoreAccount), Uri.EscapeDataString(If(ContainerName, "")), Uri.EscapeDataString(If(FolderName, "")), Uri.EscapeDataString(If(BlobName, "")), LivePeriod)
         Return Await GetSecureURIAsync("GetContainerSecureURIAsync", ParamString)
     End Function
 
@@ -128,7 +126,7 @@ Public Class AzureBlobManagerProxy
                                           BlobName As String) As Task(Of ServerReplyContext)
 
         Dim ParamString As String = String.Format("AzureStoreAccount={0}&ContainerName={1}&FolderName={2}&BlobName={3}",
-                                                   CStr(AzureStoreAccount), ContainerName, FolderName, BlobName)
+                                                   CStr(AzureStoreAccount), Uri.EscapeDataString(If(ContainerName, "")), Uri.EscapeDataString(If(FolderName, "")), Uri.EscapeDataString(If(BlobName, "")))
         ' The delete goes through ExecuteAsync, so the reply carries only the server's status
         ' and no object.
         Return Await ExecuteAsync("AzureBlobManager/DeleteBlobAsync", ParamString, False)
