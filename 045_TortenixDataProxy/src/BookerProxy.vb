@@ -42,7 +42,7 @@ Public Class BookerProxy : Inherits TortenixBaseProxy
                 If oResult.Success = False Then
                     sContext.Success = False
                     sContext.ErrorContext = oResult.ErrorContext
-                    Return oResult
+                    Return sContext
                 End If
             End If
 
@@ -57,16 +57,36 @@ Public Class BookerProxy : Inherits TortenixBaseProxy
             sSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
             sSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             sSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-            LocalDatabase.ExecuteLocalSQL(sSQL.ToString)
+            Dim oCreateResult = LocalDatabase.ExecuteLocalSQL(sSQL.ToString)
+            If oCreateResult.Success = False Then
+                sContext.Success = False
+                sContext.ErrorContext = oCreateResult.ErrorContext
+                Return sContext
+            End If
             sSQL = New System.Text.StringBuilder
             sSQL.AppendLine("CREATE INDEX " & sTableName & "_Booker On " & sTableName & " (Booker)")
-            LocalDatabase.ExecuteLocalSQL(sSQL.ToString)
+            oCreateResult = LocalDatabase.ExecuteLocalSQL(sSQL.ToString)
+            If oCreateResult.Success = False Then
+                sContext.Success = False
+                sContext.ErrorContext = oCreateResult.ErrorContext
+                Return sContext
+            End If
             ' A version of -1 is taken to mean tblSyncTables has no row for this table, so one is
             ' inserted. Otherwise the existing row is updated to the new version.
             If sv.ReplyObject = -1 Then
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sTableName & "'," & sdef & ")")
+                oCreateResult = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sTableName & "'," & sdef & ")")
+                If oCreateResult.Success = False Then
+                    sContext.Success = False
+                    sContext.ErrorContext = oCreateResult.ErrorContext
+                    Return sContext
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & sdef & " where TableName = '" & sTableName & "'")
+                oCreateResult = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & sdef & " where TableName = '" & sTableName & "'")
+                If oCreateResult.Success = False Then
+                    sContext.Success = False
+                    sContext.ErrorContext = oCreateResult.ErrorContext
+                    Return sContext
+                End If
             End If
 
 
@@ -160,12 +180,12 @@ inner join tblContact on tblContact.ContactID=Booker", UseMasterDatabase)
     End Function
     Public Async Function GetBookerByContactNameContactIDAsync(ByVal ContactName As String, ByVal ContactID As Guid, ByVal Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of BookerModel))
         Dim sParams As String
-        sParams = String.Format("ContactName={0}&ContactID={1}", ContactName, ContactID)
+        sParams = String.Format("ContactName={0}&ContactID={1}", Uri.EscapeDataString(If(ContactName, "")), ContactID)
         Return Await GetListAsync(Of BookerModel)("Booker/GetBookerByContactNameContactIDAsync", sParams, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function GetBookerByPostCodeAsync(ByVal PostCode As String, ByVal Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of BookerModel))
         Dim sParams As String
-        sParams = String.Format("PostCode={0}", PostCode)
+        sParams = String.Format("PostCode={0}", Uri.EscapeDataString(If(PostCode, "")))
         Return Await GetListAsync(Of BookerModel)("Booker/GetBookerByPostCodeAsync", sParams, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function GetBookerByZendevioContactIDAsync(ByVal ZendevioContactID As Guid, ByVal Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of BookerModel))
@@ -175,17 +195,17 @@ inner join tblContact on tblContact.ContactID=Booker", UseMasterDatabase)
     End Function
     Public Async Function GetBookerByTownAsync(ByVal Town As String, ByVal Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of BookerModel))
         Dim sParams As String
-        sParams = String.Format("Town={0}", Town)
+        sParams = String.Format("Town={0}", Uri.EscapeDataString(If(Town, "")))
         Return Await GetListAsync(Of BookerModel)("Booker/GetBookerByTownAsync", sParams, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function GetBookerByEmailAsync(ByVal Email As String, ByVal Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of BookerModel))
         Dim sParams As String
-        sParams = String.Format("Email={0}", Email)
+        sParams = String.Format("Email={0}", Uri.EscapeDataString(If(Email, "")))
         Return Await GetListAsync(Of BookerModel)("Booker/GetBookerByEmailAsync", sParams, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function GetBookerByWorkEmailAsync(ByVal WorkEmail As String, ByVal Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of BookerModel))
         Dim sParams As String
-        sParams = String.Format("WorkEmail={0}", WorkEmail)
+        sParams = String.Format("WorkEmail={0}", Uri.EscapeDataString(If(WorkEmail, "")))
         Return Await GetListAsync(Of BookerModel)("Booker/GetBookerByWorkEmailAsync", sParams, UseMaster).ConfigureAwait(False)
     End Function
 
@@ -288,7 +308,7 @@ inner join tblContact on tblContact.ContactID=Booker", UseMasterDatabase)
                         oUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                     Else
                         oUpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                        oUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", oModel.LastSyncDateTime)
+                        oUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", oModel.LastSyncDateTime))
                     End If
                     Try
                         Await oUpdateCmd.ExecuteNonQueryAsync
@@ -310,7 +330,7 @@ inner join tblContact on tblContact.ContactID=Booker", UseMasterDatabase)
                         oInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         oInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                     Else
-                        oInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                        oInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         oInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", oModel.LastSyncDateTime))
                     End If
                     Try
