@@ -59,23 +59,48 @@ Public Class CardScheduleProxy
                 sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim createTable As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If createTable.Success = False Then
+                    response.Success = False
+                    response.ErrorContext = createTable.ErrorContext
+                    Return response
+                End If
 
                 ' create the Indexs for the databases
 
                 sb = New StringBuilder
                 sb.AppendLine(String.Concat("CREATE INDEX ", strTableName, "_InvoiceTransID On ", strTableName, " (InvoiceTransID)"))
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                createTable = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If createTable.Success = False Then
+                    response.Success = False
+                    response.ErrorContext = createTable.ErrorContext
+                    Return response
+                End If
 
 
                 sb = New StringBuilder
                 sb.AppendLine(String.Concat("CREATE INDEX ", strTableName, "_Debtor On ", strTableName, " (Debtor)"))
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                createTable = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If createTable.Success = False Then
+                    response.Success = False
+                    response.ErrorContext = createTable.ErrorContext
+                    Return response
+                End If
 
                 If localVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL(String.Concat("Insert into tblSyncTables values ('", strTableName, "',", LocalTableVersionNo, ")"))
+                    createTable = LocalDatabase.ExecuteLocalSQL(String.Concat("Insert into tblSyncTables values ('", strTableName, "',", LocalTableVersionNo, ")"))
+                    If createTable.Success = False Then
+                        response.Success = False
+                        response.ErrorContext = createTable.ErrorContext
+                        Return response
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL(String.Concat("Update tblSyncTables Set VersionNo=", LocalTableVersionNo, " where TableName = '", strTableName, "'"))
+                    createTable = LocalDatabase.ExecuteLocalSQL(String.Concat("Update tblSyncTables Set VersionNo=", LocalTableVersionNo, " where TableName = '", strTableName, "'"))
+                    If createTable.Success = False Then
+                        response.Success = False
+                        response.ErrorContext = createTable.ErrorContext
+                        Return response
+                    End If
                 End If
                 response.ReplyObject = False
             End If
@@ -275,7 +300,7 @@ Public Class CardScheduleProxy
                             cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
                         Else
-                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", System.DateTime.Now)
+                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", CType(syncCardScheduleModel, BaseModel).LastSyncDateTime))
                         End If
                         Dim rc = Await cmdInsert.ExecuteNonQueryAsync()
@@ -523,15 +548,15 @@ Public Class CardScheduleProxy
                                              ProxyHelper.DataMgrInstance,
                                              Debtor.ToString,
                                              InvoiceTransID.ToString,
-                                             CardTransRef,
+                                             Uri.EscapeDataString(If(CardTransRef, "")),
                                              RefundAmount,
-                                             Narrative,
+                                             Uri.EscapeDataString(If(Narrative, "")),
                                              ParentCardTransaction.ToString)
         Return Await PostAndGetModelAsync(Of CustomerModel, CardTransactionModel)("CardSchedule/ProcessRefundAsync", Params, CustomerModel, UseMaster)
     End Function
 
     Public Async Function ValidateTransactionAsync(CardTransRef As String, CustomerModel As CustomerModel, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of CardTransactionModel))
-        Dim Params As String = String.Format("DataMgrInstance={0}&CardTransRef={1}&DataMgrInstance={2}", ProxyHelper.DataMgrInstance, CardTransRef, ProxyHelper.DataMgrInstance)
+        Dim Params As String = String.Format("DataMgrInstance={0}&CardTransRef={1}&DataMgrInstance={2}", ProxyHelper.DataMgrInstance, Uri.EscapeDataString(If(CardTransRef, "")), ProxyHelper.DataMgrInstance)
         Return Await PostAndGetModelAsync(Of CustomerModel, CardTransactionModel)("CardSchedule/ValidateTransactionAsync", Params, CustomerModel, UseMaster)
     End Function
 
