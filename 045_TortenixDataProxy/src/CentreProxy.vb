@@ -65,7 +65,7 @@ Public Class CentreProxy
                     If Not dropreply.Success Then
                         rc.Success = False
                         rc.ErrorContext = dropreply.ErrorContext
-                        Return dropreply
+                        Return rc
                     End If
                 End If
 
@@ -85,26 +85,56 @@ Public Class CentreProxy
                 sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                Dim createreply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createreply.Success Then
+                    rc.Success = False
+                    rc.ErrorContext = createreply.ErrorContext
+                    Return rc
+                End If
 
                 sql = New StringBuilder
                 sql.AppendLine("CREATE INDEX " & TableName & "_Area On " & TableName & " (Area)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createreply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createreply.Success Then
+                    rc.Success = False
+                    rc.ErrorContext = createreply.ErrorContext
+                    Return rc
+                End If
 
                 sql = New StringBuilder
                 sql.AppendLine("CREATE INDEX " & TableName & "_Manager On " & TableName & " (Manager)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createreply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createreply.Success Then
+                    rc.Success = False
+                    rc.ErrorContext = createreply.ErrorContext
+                    Return rc
+                End If
 
                 sql = New StringBuilder
                 sql.AppendLine("CREATE INDEX " & TableName & "_CentreID On " & TableName & " (CentreID)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createreply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createreply.Success Then
+                    rc.Success = False
+                    rc.ErrorContext = createreply.ErrorContext
+                    Return rc
+                End If
 
                 ' A version of -1 means tblSyncTables has no row for this table yet, so one is
                 ' inserted; otherwise the existing row is updated.
                 If versionreply.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentVersionNumber & ")")
+                    createreply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentVersionNumber & ")")
+                    If Not createreply.Success Then
+                        rc.Success = False
+                        rc.ErrorContext = createreply.ErrorContext
+                        Return rc
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersionNumber & " where TableName = '" & TableName & "'")
+                    createreply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersionNumber & " where TableName = '" & TableName & "'")
+                    If Not createreply.Success Then
+                        rc.Success = False
+                        rc.ErrorContext = createreply.ErrorContext
+                        Return rc
+                    End If
                 End If
 
                 rc.ReplyObject = False
@@ -205,12 +235,12 @@ inner join tblContact on tblContact.ContactID=CentreID", UseMasterDatabase)
     End Function
 
     Public Async Function GetCentreByContactNameContactIDAsync(ContactName As String, ContactID As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of CentreModel))
-        Dim Parameters As String = $"ContactName={ContactName}&ContactID={ContactID}"
+        Dim Parameters As String = $"ContactName={Uri.EscapeDataString(If(ContactName, ""))}&ContactID={ContactID}"
         Return Await GetListAsync(Of CentreModel)("Centre/GetCentreByContactNameContactIDAsync", Parameters, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCentreByPostCodeAsync(PostCode As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of CentreModel))
-        Dim Parameters As String = $"PostCode={PostCode}"
+        Dim Parameters As String = $"PostCode={Uri.EscapeDataString(If(PostCode, ""))}"
         Return Await GetListAsync(Of CentreModel)("Centre/GetCentreByPostCodeAsync", Parameters, UseMaster).ConfigureAwait(False)
     End Function
 
@@ -220,17 +250,17 @@ inner join tblContact on tblContact.ContactID=CentreID", UseMasterDatabase)
     End Function
 
     Public Async Function GetCentreByTownAsync(Town As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of CentreModel))
-        Dim Parameters As String = $"Town={Town}"
+        Dim Parameters As String = $"Town={Uri.EscapeDataString(If(Town, ""))}"
         Return Await GetListAsync(Of CentreModel)("Centre/GetCentreByTownAsync", Parameters, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCentreByEmailAsync(Email As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of CentreModel))
-        Dim Parameters As String = $"Email={Email}"
+        Dim Parameters As String = $"Email={Uri.EscapeDataString(If(Email, ""))}"
         Return Await GetListAsync(Of CentreModel)("Centre/GetCentreByEmailAsync", Parameters, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCentreByWorkEmailAsync(WorkEmail As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of CentreModel))
-        Dim Parameters As String = $"WorkEmail={WorkEmail}"
+        Dim Parameters As String = $"WorkEmail={Uri.EscapeDataString(If(WorkEmail, ""))}"
         Return Await GetListAsync(Of CentreModel)("Centre/GetCentreByWorkEmailAsync", Parameters, UseMaster).ConfigureAwait(False)
     End Function
 
@@ -341,7 +371,7 @@ inner join tblContact on tblContact.ContactID=CentreID", UseMasterDatabase)
                             updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             updateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            updateCommand.Parameters.AddWithValue("@LastSyncDateTime", SyncModel.LastSyncDateTime)
+                            updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", SyncModel.LastSyncDateTime))
                         End If
                         Await updateCommand.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -364,7 +394,7 @@ inner join tblContact on tblContact.ContactID=CentreID", UseMasterDatabase)
                             insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            insertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            insertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", SyncModel.LastSyncDateTime))
                         End If
                         Await insertCommand.ExecuteNonQueryAsync
