@@ -45,7 +45,7 @@ Public Class ContactActivityProxy
                     If Not DropReply.Success Then
                         Reply.Success = False
                         Reply.ErrorContext = DropReply.ErrorContext
-                        Return DropReply
+                        Return Reply
                     End If
                 End If
 
@@ -83,30 +83,65 @@ Public Class ContactActivityProxy
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim CreateReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateReply.Success Then
+                    Reply.Success = False
+                    Reply.ErrorContext = CreateReply.ErrorContext
+                    Return Reply
+                End If
 
                 sb = New StringBuilder
                 sb.AppendLine("CREATE INDEX " & TableName & "_UserID On " & TableName & " (UserID)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateReply.Success Then
+                    Reply.Success = False
+                    Reply.ErrorContext = CreateReply.ErrorContext
+                    Return Reply
+                End If
                 sb = New StringBuilder
                 sb.AppendLine("CREATE INDEX " & TableName & "_CampaignStage On " & TableName & " (CampaignStage)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateReply.Success Then
+                    Reply.Success = False
+                    Reply.ErrorContext = CreateReply.ErrorContext
+                    Return Reply
+                End If
                 sb = New StringBuilder
                 sb.AppendLine("CREATE INDEX " & TableName & "_ProviderMessageID On " & TableName & " (ProviderMessageID)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateReply.Success Then
+                    Reply.Success = False
+                    Reply.ErrorContext = CreateReply.ErrorContext
+                    Return Reply
+                End If
                 sb = New StringBuilder
                 ' Column order matches the four-value lookup below, so that query can use this
                 ' index.
                 sb.AppendLine("CREATE INDEX " & TableName & "_CompletedScheduledTimeContactActivityTypeRetryNo On " & TableName & " (Completed,ScheduledTime,ContactActivityType,RetryNo)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateReply.Success Then
+                    Reply.Success = False
+                    Reply.ErrorContext = CreateReply.ErrorContext
+                    Return Reply
+                End If
                 ' A version of -1 is taken to mean tblSyncTables has no row for this table
                 ' yet, so one is inserted. Otherwise the existing row is updated. The literal
                 ' 4 here and in the update must stay equal to ValidatedVersionNo, or the table
                 ' is rebuilt on every start.
                 If CurrentLocalVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',4)")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',4)")
+                    If Not CreateReply.Success Then
+                        Reply.Success = False
+                        Reply.ErrorContext = CreateReply.ErrorContext
+                        Return Reply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=4 where TableName = '" & TableName & "'")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=4 where TableName = '" & TableName & "'")
+                    If Not CreateReply.Success Then
+                        Reply.Success = False
+                        Reply.ErrorContext = CreateReply.ErrorContext
+                        Return Reply
+                    End If
                 End If
                 ' False tells the caller that the table was just created empty.
                 ' GetContactActivityToSyncAsync passes this flag on to GetToSyncAsync.
@@ -186,7 +221,7 @@ Public Class ContactActivityProxy
     End Function
 
     Public Async Function GetContactActivityByProviderMessageIDAsync(ProviderMessageID As String, ContactActivityDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ContactActivityModel))
-        Dim ReplySQL As String = String.Format("ProviderMessageID={0}&ContactActivityDependantsMask={1}", ProviderMessageID, ContactActivityDependantsMask)
+        Dim ReplySQL As String = String.Format("ProviderMessageID={0}&ContactActivityDependantsMask={1}", Uri.EscapeDataString(If(ProviderMessageID, "")), ContactActivityDependantsMask)
         Return Await GetListAsync(Of ContactActivityModel)("ContactActivity/GetContactActivityByProviderMessageIDAsync", ReplySQL, UseMaster).ConfigureAwait(False)
     End Function
 
@@ -355,7 +390,7 @@ Public Class ContactActivityProxy
                                 UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             Else
                                 UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                                UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+                                UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Model.LastSyncDateTime))
                             End If
 
                             Await UpdateCmd.ExecuteNonQueryAsync()
@@ -389,7 +424,7 @@ Public Class ContactActivityProxy
                                 InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             Else
-                                InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                                 InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Model.LastSyncDateTime))
                             End If
 
