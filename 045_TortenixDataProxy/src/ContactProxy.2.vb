@@ -9,7 +9,7 @@ Partial Public Class ContactProxy
     ''' value, so a call without email or landline sends "Email=&amp;Landline1=".
     ''' </summary>
     Public Async Function SelectMatchingOrganisationAsync(ContactName As String, AddressLine1 As String, Email As String, Landline1 As String, PostCode As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of Contact_SelectMatchingOrganisationModel))
-        Dim _Args As String = String.Format("ContactName={0}&AddressLine1={1}&Email={2}&Landline1={3}&PostCode={4}", ContactName, AddressLine1, Email, Landline1, PostCode)
+        Dim _Args As String = String.Format("ContactName={0}&AddressLine1={1}&Email={2}&Landline1={3}&PostCode={4}", Uri.EscapeDataString(If(ContactName, "")), Uri.EscapeDataString(If(AddressLine1, "")), Uri.EscapeDataString(If(Email, "")), Uri.EscapeDataString(If(Landline1, "")), Uri.EscapeDataString(If(PostCode, "")))
         ' ConfigureAwait(False) lets the continuation run off the caller's synchronization
         ' context, so a caller blocking on this task from a UI thread does not wait on itself.
         Return Await Me.GetListAsync(Of Contact_SelectMatchingOrganisationModel)("Contact/SelectMatchingOrganisationAsync", _Args, UseMaster).ConfigureAwait(False)
@@ -34,11 +34,11 @@ Partial Public Class ContactProxy
     End Function
 
     Public Async Function GetContactByContactNameContactIDAsync(ContactName As String, ContactID As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ContactModel))
-        Dim _Args As String = String.Format("ContactName={0}&ContactID={1}", ContactName, ContactID)
+        Dim _Args As String = String.Format("ContactName={0}&ContactID={1}", Uri.EscapeDataString(If(ContactName, "")), ContactID)
         Return Await Me.GetListAsync(Of ContactModel)("Contact/GetContactByContactNameContactIDAsync", _Args, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function GetContactByPostCodeAsync(PostCode As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ContactModel))
-        Dim _Args As String = String.Format("PostCode={0}", PostCode)
+        Dim _Args As String = String.Format("PostCode={0}", Uri.EscapeDataString(If(PostCode, "")))
         Return Await Me.GetListAsync(Of ContactModel)("Contact/GetContactByPostCodeAsync", _Args, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function GetContactByZendevioContactIDAsync(ZendevioContactID As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ContactModel))
