@@ -13,7 +13,7 @@ Partial Public Class ContactProxy
     ''' <returns> Return list of ContactModel. and ReplyObject size will be 0 if not found.</returns>
     Public Async Function GetContactByTownAsync(ByVal Town As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ContactModel))
         ' The value is placed after "Town=" as given, so "Canton" gives "Town=Canton".
-        Dim cParameter As String = String.Format("Town={0}", Town)
+        Dim cParameter As String = String.Format("Town={0}", Uri.EscapeDataString(If(Town, "")))
         Return Await Me.GetListAsync(Of ContactModel)("Contact/GetContactByTownAsync", cParameter, UseMaster).ConfigureAwait(False)
     End Function
 
@@ -25,7 +25,7 @@ Partial Public Class ContactProxy
     ''' <returns> Return list of ContactModel. and ReplyObject size will be 0 if not found.</returns>
     Public Async Function GetContactByEmailAsync(ByVal Email As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ContactModel))
         ' The value is placed after "Email=" as given, so "email.com" gives "Email=email.com".
-        Dim cParameter As String = String.Format("Email={0}", Email)
+        Dim cParameter As String = String.Format("Email={0}", Uri.EscapeDataString(If(Email, "")))
         Return Await Me.GetListAsync(Of ContactModel)("Contact/GetContactByEmailAsync", cParameter, UseMaster).ConfigureAwait(False)
     End Function
 
@@ -38,7 +38,7 @@ Partial Public Class ContactProxy
     ''' <returns> Return list of ContactModel. and ReplyObject size will be 0 if not found.</returns>
     Public Async Function GetContactByWorkEmailAsync(ByVal WorkEmail As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ContactModel))
         ' The value is placed after "WorkEmail=" as given.
-        Dim cParameter As String = String.Format("WorkEmail={0}", WorkEmail)
+        Dim cParameter As String = String.Format("WorkEmail={0}", Uri.EscapeDataString(If(WorkEmail, "")))
         Return Await Me.GetListAsync(Of ContactModel)("Contact/GetContactByWorkEmailAsync", cParameter, UseMaster).ConfigureAwait(False)
     End Function
 
