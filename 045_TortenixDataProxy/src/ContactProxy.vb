@@ -249,7 +249,7 @@ Partial Public Class ContactProxy
         Dim respContext As ServerModelListReplyContext(Of Contact_FindOrganisationsModel)
         ' Values are formatted with String.Format's default conversions and are put into the query
         ' string as they come.
-        Dim fullURL As String = String.Format("ContactName={0}&BusinessType={1}&Longitude={2}&Latitude={3}&RadiusInKm={4}", ContactName, BusinessType, Longitude, Latitude, RadiusInKm)
+        Dim fullURL As String = String.Format("ContactName={0}&BusinessType={1}&Longitude={2}&Latitude={3}&RadiusInKm={4}", Uri.EscapeDataString(If(ContactName, "")), BusinessType, Longitude, Latitude, RadiusInKm)
         respContext = Await Me.GetListAsync(Of Contact_FindOrganisationsModel)("Contact/FindOrganisationsAsync", fullURL, UseMaster).ConfigureAwait(False)
         Return respContext
     End Function
@@ -260,7 +260,7 @@ Partial Public Class ContactProxy
     ''' </summary>
     Public Async Function SelectMatchingIndividualAsync(ByVal Title As String, ByVal FirstName As String, ByVal LastName As String, ByVal ContactCategory As Integer, ByVal AddressLine1 As String, ByVal Email As String, ByVal Landline1 As String, ByVal Mobile1 As String, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of Contact_SelectMatchingIndividualModel))
         Dim respContext As ServerModelListReplyContext(Of Contact_SelectMatchingIndividualModel)
-        Dim fullURL As String = String.Format("Title={0}&FirstName={1}&LastName={2}&ContactCategory={3}&AddressLine1={4}&Email={5}&Landline1={6}&Mobile1={7}", Title, FirstName, LastName, ContactCategory, AddressLine1, Email, Landline1, Mobile1)
+        Dim fullURL As String = String.Format("Title={0}&FirstName={1}&LastName={2}&ContactCategory={3}&AddressLine1={4}&Email={5}&Landline1={6}&Mobile1={7}", Uri.EscapeDataString(If(Title, "")), Uri.EscapeDataString(If(FirstName, "")), Uri.EscapeDataString(If(LastName, "")), ContactCategory, Uri.EscapeDataString(If(AddressLine1, "")), Uri.EscapeDataString(If(Email, "")), Uri.EscapeDataString(If(Landline1, "")), Uri.EscapeDataString(If(Mobile1, "")))
         respContext = Await Me.GetListAsync(Of Contact_SelectMatchingIndividualModel)("Contact/SelectMatchingIndividualAsync", fullURL, UseMaster).ConfigureAwait(False)
         Return respContext
     End Function
