@@ -64,7 +64,7 @@ Public Class CustomerProxy
                     If DropResult.Success = False Then
                         reply.Success = False
                         reply.ErrorContext = DropResult.ErrorContext
-                        Return DropResult
+                        Return reply
                     End If
                 End If
                 Dim CreateTableSQL As New StringBuilder
@@ -105,23 +105,53 @@ Public Class CustomerProxy
                 CreateTableSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 CreateTableSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString)
+                Dim CreateResult As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString)
+                If CreateResult.Success = False Then
+                    reply.Success = False
+                    reply.ErrorContext = CreateResult.ErrorContext
+                    Return reply
+                End If
                 CreateTableSQL = New StringBuilder
                 CreateTableSQL.AppendLine("CREATE INDEX " & TableName & "_CustomerID On " & TableName & " (CustomerID)")
-                LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString)
+                If CreateResult.Success = False Then
+                    reply.Success = False
+                    reply.ErrorContext = CreateResult.ErrorContext
+                    Return reply
+                End If
                 CreateTableSQL = New StringBuilder
                 CreateTableSQL.AppendLine("CREATE INDEX " & TableName & "_CustomerNo On " & TableName & " (CustomerNo)")
-                LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString)
+                If CreateResult.Success = False Then
+                    reply.Success = False
+                    reply.ErrorContext = CreateResult.ErrorContext
+                    Return reply
+                End If
                 CreateTableSQL = New StringBuilder
                 CreateTableSQL.AppendLine("CREATE INDEX " & TableName & "_CustomerPrefix On " & TableName & " (CustomerPrefix)")
-                LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString)
+                If CreateResult.Success = False Then
+                    reply.Success = False
+                    reply.ErrorContext = CreateResult.ErrorContext
+                    Return reply
+                End If
                 ' A version result of -1 is handled as "no row for this table in
                 ' tblSyncTables", so a row is inserted. Any other value updates the existing
                 ' row to the current version.
                 If VersionNoResult.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & localDBVersion & ")")
+                    CreateResult = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & localDBVersion & ")")
+                    If CreateResult.Success = False Then
+                        reply.Success = False
+                        reply.ErrorContext = CreateResult.ErrorContext
+                        Return reply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & localDBVersion & " where TableName = '" & TableName & "'")
+                    CreateResult = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & localDBVersion & " where TableName = '" & TableName & "'")
+                    If CreateResult.Success = False Then
+                        reply.Success = False
+                        reply.ErrorContext = CreateResult.ErrorContext
+                        Return reply
+                    End If
                 End If
                 ' False tells the caller that the table was just created or rebuilt and holds
                 ' no rows. GetCustomerToSyncAsync passes this flag on to GetToSyncAsync
@@ -213,21 +243,21 @@ Public Class CustomerProxy
     End Function
     Public Async Function GetCustomerByCustomerPrefixAsync(ByVal CustomerPrefix As String, ByVal CustomerDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of CustomerModel))
 
-        Dim KeyValues As String = $"CustomerPrefix={CustomerPrefix}&CustomerDependantsMask={CustomerDependantsMask}"
+        Dim KeyValues As String = $"CustomerPrefix={Uri.EscapeDataString(If(CustomerPrefix, ""))}&CustomerDependantsMask={CustomerDependantsMask}"
 
         Return Await GetListAsync(Of CustomerModel)("Customer/GetCustomerByCustomerPrefixAsync", KeyValues, UseMaster).ConfigureAwait(False)
 
     End Function
     Public Async Function GetCustomerByContactNameContactIDAsync(ByVal ContactName As String, ByVal ContactID As Guid, ByVal CustomerDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of CustomerModel))
 
-        Dim KeyValues As String = $"ContactName={ContactName}&ContactID={ContactID}&CustomerDependantsMask={CustomerDependantsMask}"
+        Dim KeyValues As String = $"ContactName={Uri.EscapeDataString(If(ContactName, ""))}&ContactID={ContactID}&CustomerDependantsMask={CustomerDependantsMask}"
 
         Return Await GetListAsync(Of CustomerModel)("Customer/GetCustomerByContactNameContactIDAsync", KeyValues, UseMaster).ConfigureAwait(False)
 
     End Function
     Public Async Function GetCustomerByPostCodeAsync(ByVal PostCode As String, ByVal CustomerDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of CustomerModel))
 
-        Dim KeyValues As String = $"PostCode={PostCode}&CustomerDependantsMask={CustomerDependantsMask}"
+        Dim KeyValues As String = $"PostCode={Uri.EscapeDataString(If(PostCode, ""))}&CustomerDependantsMask={CustomerDependantsMask}"
 
         Return Await GetListAsync(Of CustomerModel)("Customer/GetCustomerByPostCodeAsync", KeyValues, UseMaster).ConfigureAwait(False)
 
@@ -241,21 +271,21 @@ Public Class CustomerProxy
     End Function
     Public Async Function GetCustomerByTownAsync(ByVal Town As String, ByVal CustomerDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of CustomerModel))
 
-        Dim KeyValues As String = $"Town={Town}&CustomerDependantsMask={CustomerDependantsMask}"
+        Dim KeyValues As String = $"Town={Uri.EscapeDataString(If(Town, ""))}&CustomerDependantsMask={CustomerDependantsMask}"
 
         Return Await GetListAsync(Of CustomerModel)("Customer/GetCustomerByTownAsync", KeyValues, UseMaster).ConfigureAwait(False)
 
     End Function
     Public Async Function GetCustomerByEmailAsync(ByVal Email As String, ByVal CustomerDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of CustomerModel))
 
-        Dim KeyValues As String = $"Email={Email}&CustomerDependantsMask={CustomerDependantsMask}"
+        Dim KeyValues As String = $"Email={Uri.EscapeDataString(If(Email, ""))}&CustomerDependantsMask={CustomerDependantsMask}"
 
         Return Await GetListAsync(Of CustomerModel)("Customer/GetCustomerByEmailAsync", KeyValues, UseMaster).ConfigureAwait(False)
 
     End Function
     Public Async Function GetCustomerByWorkEmailAsync(ByVal WorkEmail As String, ByVal CustomerDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of CustomerModel))
 
-        Dim KeyValues As String = $"WorkEmail={WorkEmail}&CustomerDependantsMask={CustomerDependantsMask}"
+        Dim KeyValues As String = $"WorkEmail={Uri.EscapeDataString(If(WorkEmail, ""))}&CustomerDependantsMask={CustomerDependantsMask}"
 
         Return Await GetListAsync(Of CustomerModel)("Customer/GetCustomerByWorkEmailAsync", KeyValues, UseMaster).ConfigureAwait(False)
 
@@ -369,7 +399,7 @@ Public Class CustomerProxy
                             sqlUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             sqlUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            sqlUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", syncCustomerModel.LastSyncDateTime)
+                            sqlUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncCustomerModel.LastSyncDateTime))
                         End If
                         ' The first failed write ends the whole batch. The reply carries the
                         ' command text with its parameter values, and rows written before it
@@ -413,7 +443,7 @@ Public Class CustomerProxy
                             sqlInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             sqlInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            sqlInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            sqlInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             sqlInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncCustomerModel.LastSyncDateTime))
                         End If
                         ' As with the update, the first failed insert stops the loop. The
