@@ -63,13 +63,13 @@ Partial Public Class DebtorProxy
     End Function
 
     Public Async Function GetDebtorByContactNameContactIDAsync(ContactName As String, ContactID As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of DebtorModel))
-        Dim query As String = String.Format("ContactName={0}&ContactID={1}", ContactName, ContactID)
+        Dim query As String = String.Format("ContactName={0}&ContactID={1}", Uri.EscapeDataString(If(ContactName, "")), ContactID)
         Dim retModel = Await GetListAsync(Of DebtorModel)("Debtor/GetDebtorByContactNameContactIDAsync", query, UseMaster).ConfigureAwait(False)
         Return retModel
     End Function
 
     Public Async Function GetDebtorByPostCodeAsync(PostCode As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of DebtorModel))
-        Dim query As String = String.Format("PostCode={0}", PostCode)
+        Dim query As String = String.Format("PostCode={0}", Uri.EscapeDataString(If(PostCode, "")))
         Dim retModel = Await GetListAsync(Of DebtorModel)("Debtor/GetDebtorByPostCodeAsync", query, UseMaster).ConfigureAwait(False)
         Return retModel
     End Function
