@@ -42,7 +42,7 @@ Partial Public Class DebtorProxy
 
         ' Town is placed into the query string exactly as passed, so a Nothing value yields
         ' "Town=".
-        strQueryparameters = String.Format("Town={0}", Town)
+        strQueryparameters = String.Format("Town={0}", Uri.EscapeDataString(If(Town, "")))
         oServerReplyResult = Await GetListAsync(Of DebtorModel)("Debtor/GetDebtorByTownAsync", strQueryparameters, UseMaster).ConfigureAwait(False)
 
         Return oServerReplyResult
@@ -61,7 +61,7 @@ Partial Public Class DebtorProxy
 
         ' The personal email is matched through its own endpoint, separate from the work email
         ' lookup below.
-        strQueryparameters = String.Format("Email={0}", Email)
+        strQueryparameters = String.Format("Email={0}", Uri.EscapeDataString(If(Email, "")))
         oServerReplyResult = Await GetListAsync(Of DebtorModel)("Debtor/GetDebtorByEmailAsync", strQueryparameters, UseMaster).ConfigureAwait(False)
 
         Return oServerReplyResult
@@ -78,7 +78,7 @@ Partial Public Class DebtorProxy
         Dim strQueryparameters As String
         Dim oServerReplyResult As ServerModelListReplyContext(Of DebtorModel)
 
-        strQueryparameters = String.Format("WorkEmail={0}", WorkEmail)
+        strQueryparameters = String.Format("WorkEmail={0}", Uri.EscapeDataString(If(WorkEmail, "")))
         oServerReplyResult = Await GetListAsync(Of DebtorModel)("Debtor/GetDebtorByWorkEmailAsync", strQueryparameters, UseMaster).ConfigureAwait(False)
 
         Return oServerReplyResult
