@@ -52,7 +52,7 @@ Public Class DiscountCodeProxy
                         reply.Success = False
                         reply.ErrorContext = dropTableResults.ErrorContext
                         ' Stop before creating anything if the old table could not be dropped.
-                        Return dropTableResults
+                        Return reply
                     End If
                 End If
 
@@ -82,39 +82,89 @@ Public Class DiscountCodeProxy
                 sqlBuilder.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sqlBuilder.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sqlBuilder.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sqlBuilder.ToString)
+                Dim createTableResults = LocalDatabase.ExecuteLocalSQL(sqlBuilder.ToString)
+                If Not createTableResults.Success Then
+                    reply.Success = False
+                    reply.ErrorContext = createTableResults.ErrorContext
+                    Return reply
+                End If
 
                 sqlBuilder = New Text.StringBuilder
                 ' Index names carry the table name because SQLite index names share one namespace
                 ' per database. This lets the normal and Master tables each have their own set.
                 sqlBuilder.AppendLine("CREATE INDEX " & TableName & "_ExamSession On " & TableName & " (ExamSession)")
-                LocalDatabase.ExecuteLocalSQL(sqlBuilder.ToString)
+                createTableResults = LocalDatabase.ExecuteLocalSQL(sqlBuilder.ToString)
+                If Not createTableResults.Success Then
+                    reply.Success = False
+                    reply.ErrorContext = createTableResults.ErrorContext
+                    Return reply
+                End If
                 sqlBuilder = New Text.StringBuilder
                 sqlBuilder.AppendLine("CREATE INDEX " & TableName & "_ServiceType On " & TableName & " (ServiceType)")
-                LocalDatabase.ExecuteLocalSQL(sqlBuilder.ToString)
+                createTableResults = LocalDatabase.ExecuteLocalSQL(sqlBuilder.ToString)
+                If Not createTableResults.Success Then
+                    reply.Success = False
+                    reply.ErrorContext = createTableResults.ErrorContext
+                    Return reply
+                End If
                 sqlBuilder = New Text.StringBuilder
                 sqlBuilder.AppendLine("CREATE INDEX " & TableName & "_Audition On " & TableName & " (Audition)")
-                LocalDatabase.ExecuteLocalSQL(sqlBuilder.ToString)
+                createTableResults = LocalDatabase.ExecuteLocalSQL(sqlBuilder.ToString)
+                If Not createTableResults.Success Then
+                    reply.Success = False
+                    reply.ErrorContext = createTableResults.ErrorContext
+                    Return reply
+                End If
                 sqlBuilder = New Text.StringBuilder
                 sqlBuilder.AppendLine("CREATE INDEX " & TableName & "_ActivityLevel On " & TableName & " (ActivityLevel)")
-                LocalDatabase.ExecuteLocalSQL(sqlBuilder.ToString)
+                createTableResults = LocalDatabase.ExecuteLocalSQL(sqlBuilder.ToString)
+                If Not createTableResults.Success Then
+                    reply.Success = False
+                    reply.ErrorContext = createTableResults.ErrorContext
+                    Return reply
+                End If
                 sqlBuilder = New Text.StringBuilder
                 sqlBuilder.AppendLine("CREATE INDEX " & TableName & "_ActivitySection On " & TableName & " (ActivitySection)")
-                LocalDatabase.ExecuteLocalSQL(sqlBuilder.ToString)
+                createTableResults = LocalDatabase.ExecuteLocalSQL(sqlBuilder.ToString)
+                If Not createTableResults.Success Then
+                    reply.Success = False
+                    reply.ErrorContext = createTableResults.ErrorContext
+                    Return reply
+                End If
                 sqlBuilder = New Text.StringBuilder
                 sqlBuilder.AppendLine("CREATE INDEX " & TableName & "_EventID On " & TableName & " (EventID)")
-                LocalDatabase.ExecuteLocalSQL(sqlBuilder.ToString)
+                createTableResults = LocalDatabase.ExecuteLocalSQL(sqlBuilder.ToString)
+                If Not createTableResults.Success Then
+                    reply.Success = False
+                    reply.ErrorContext = createTableResults.ErrorContext
+                    Return reply
+                End If
                 sqlBuilder = New Text.StringBuilder
                 sqlBuilder.AppendLine("CREATE INDEX " & TableName & "_DiscountCode On " & TableName & " (DiscountCode)")
-                LocalDatabase.ExecuteLocalSQL(sqlBuilder.ToString)
+                createTableResults = LocalDatabase.ExecuteLocalSQL(sqlBuilder.ToString)
+                If Not createTableResults.Success Then
+                    reply.Success = False
+                    reply.ErrorContext = createTableResults.ErrorContext
+                    Return reply
+                End If
 
                 If versionNoResults.ReplyObject = -1 Then
                     ' A version of -1 means tblSyncTables has no row for this table yet. The
                     ' insert is positional, so it relies on that table's columns being the table
                     ' name followed by the version number.
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & TableVersionNo & ")")
+                    createTableResults = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & TableVersionNo & ")")
+                    If Not createTableResults.Success Then
+                        reply.Success = False
+                        reply.ErrorContext = createTableResults.ErrorContext
+                        Return reply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVersionNo & " where TableName = '" & TableName & "'")
+                    createTableResults = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVersionNo & " where TableName = '" & TableName & "'")
+                    If Not createTableResults.Success Then
+                        reply.Success = False
+                        reply.ErrorContext = createTableResults.ErrorContext
+                        Return reply
+                    End If
                 End If
                 ' False tells the caller that the table was dropped or newly created and now holds
                 ' no rows. GetDiscountCodeToSyncAsync passes this flag on to GetToSyncAsync.
@@ -250,7 +300,7 @@ Public Class DiscountCodeProxy
     Public Async Function GetDiscountCodeByDiscountCodeAsync(ByVal DiscountCode As String,
                                                        Optional ByVal UseMaster As Boolean = False) _
     As Task(Of ServerModelListReplyContext(Of DiscountCodeModel))
-        Dim requestQuery = $"DiscountCode={DiscountCode}"
+        Dim requestQuery = $"DiscountCode={Uri.EscapeDataString(If(DiscountCode, ""))}"
         Return Await MyBase.GetListAsync(Of DiscountCodeModel)("DiscountCode/GetDiscountCodeByDiscountCodeAsync", requestQuery, UseMaster).ConfigureAwait(False)
     End Function
 #End Region
@@ -400,7 +450,7 @@ Public Class DiscountCodeProxy
                             UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", discountCodeModel.LastSyncDateTime)
+                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", discountCodeModel.LastSyncDateTime))
                         End If
                         Await UpdateCommand.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -436,7 +486,7 @@ Public Class DiscountCodeProxy
                             InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", discountCodeModel.LastSyncDateTime))
                         End If
                         Await InsertCommand.ExecuteNonQueryAsync()
