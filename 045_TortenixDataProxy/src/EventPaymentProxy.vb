@@ -77,7 +77,7 @@ Public Class EventPaymentProxy
 
     Public Async Function GetEventPaymentByPaymentTransactionRefAsync(PaymentTransactionRef As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of EventPaymentModel))
 
-        Dim Query As String = String.Format("PaymentTransactionRef={0}", PaymentTransactionRef)
+        Dim Query As String = String.Format("PaymentTransactionRef={0}", Uri.EscapeDataString(If(PaymentTransactionRef, "")))
 
         Return Await GetListAsync(Of EventPaymentModel)("EventPayment/GetEventPaymentByPaymentTransactionRefAsync", Query, UseMaster).ConfigureAwait(False)
 
