@@ -24,7 +24,7 @@ Partial Public Class ExamSessionProxy
     ''' entries.
     ''' </summary>
     Public Async Function GetExamSessionByExamSessionCodeAsync(ByVal ExamSessionCode As String, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
-        Dim cmd = String.Format("ExamSessionCode={0}", ExamSessionCode)
+        Dim cmd = String.Format("ExamSessionCode={0}", Uri.EscapeDataString(If(ExamSessionCode, "")))
         Return Await GetListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionByExamSessionCodeAsync", cmd, UseMaster).ConfigureAwait(False)
     End Function
 
