@@ -88,35 +88,71 @@ Public Class IssueProxy
                 sbTable.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sbTable.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(sbTable.ToString)
+                Dim srcr = LocalDatabase.ExecuteLocalSQL(sbTable.ToString)
+                If Not srcr.Success Then
+                    scr.Success = False : scr.ErrorContext = srcr.ErrorContext
+                    Return scr
+                End If
 
                 sbTable = New Text.StringBuilder()
                 ' One index per column that a lookup filters on or joins through. The index names
                 ' carry the table name so that the plain and Master tables do not clash.
                 sbTable.AppendLine("CREATE INDEX " & LocalTableName & "_IssueSeverity On " & LocalTableName & " (IssueSeverity)")
-                LocalDatabase.ExecuteLocalSQL(sbTable.ToString)
+                srcr = LocalDatabase.ExecuteLocalSQL(sbTable.ToString)
+                If Not srcr.Success Then
+                    scr.Success = False : scr.ErrorContext = srcr.ErrorContext
+                    Return scr
+                End If
                 sbTable = New Text.StringBuilder()
                 sbTable.AppendLine("CREATE INDEX " & LocalTableName & "_IssueArea On " & LocalTableName & " (IssueArea)")
-                LocalDatabase.ExecuteLocalSQL(sbTable.ToString)
+                srcr = LocalDatabase.ExecuteLocalSQL(sbTable.ToString)
+                If Not srcr.Success Then
+                    scr.Success = False : scr.ErrorContext = srcr.ErrorContext
+                    Return scr
+                End If
                 sbTable = New Text.StringBuilder()
                 sbTable.AppendLine("CREATE INDEX " & LocalTableName & "_IssueClassification On " & LocalTableName & " (IssueClassification)")
-                LocalDatabase.ExecuteLocalSQL(sbTable.ToString)
+                srcr = LocalDatabase.ExecuteLocalSQL(sbTable.ToString)
+                If Not srcr.Success Then
+                    scr.Success = False : scr.ErrorContext = srcr.ErrorContext
+                    Return scr
+                End If
                 sbTable = New Text.StringBuilder()
                 sbTable.AppendLine("CREATE INDEX " & LocalTableName & "_IssueTeam On " & LocalTableName & " (IssueTeam)")
-                LocalDatabase.ExecuteLocalSQL(sbTable.ToString)
+                srcr = LocalDatabase.ExecuteLocalSQL(sbTable.ToString)
+                If Not srcr.Success Then
+                    scr.Success = False : scr.ErrorContext = srcr.ErrorContext
+                    Return scr
+                End If
                 sbTable = New Text.StringBuilder()
                 sbTable.AppendLine("CREATE INDEX " & LocalTableName & "_CustomerID On " & LocalTableName & " (CustomerID)")
-                LocalDatabase.ExecuteLocalSQL(sbTable.ToString)
+                srcr = LocalDatabase.ExecuteLocalSQL(sbTable.ToString)
+                If Not srcr.Success Then
+                    scr.Success = False : scr.ErrorContext = srcr.ErrorContext
+                    Return scr
+                End If
                 sbTable = New Text.StringBuilder()
                 sbTable.AppendLine("CREATE INDEX " & LocalTableName & "_RaisedByZendevioID On " & LocalTableName & " (RaisedByZendevioID)")
-                LocalDatabase.ExecuteLocalSQL(sbTable.ToString)
+                srcr = LocalDatabase.ExecuteLocalSQL(sbTable.ToString)
+                If Not srcr.Success Then
+                    scr.Success = False : scr.ErrorContext = srcr.ErrorContext
+                    Return scr
+                End If
                 sbTable = New Text.StringBuilder()
                 sbTable.AppendLine("CREATE INDEX " & LocalTableName & "_IssueStatus On " & LocalTableName & " (IssueStatus)")
-                LocalDatabase.ExecuteLocalSQL(sbTable.ToString)
+                srcr = LocalDatabase.ExecuteLocalSQL(sbTable.ToString)
+                If Not srcr.Success Then
+                    scr.Success = False : scr.ErrorContext = srcr.ErrorContext
+                    Return scr
+                End If
 
                 ' A version of -1 means the table had no tblSyncTables row, so one is inserted.
                 ' Otherwise the existing row is moved to version 12.
-                If src.ReplyObject = -1 Then LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "',12)") Else LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=12 where TableName = '" & LocalTableName & "'")
+                If src.ReplyObject = -1 Then srcr = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "',12)") Else srcr = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=12 where TableName = '" & LocalTableName & "'")
+                If Not srcr.Success Then
+                    scr.Success = False : scr.ErrorContext = srcr.ErrorContext
+                    Return scr
+                End If
 
                 ' False is the signal that the table was just built. GetIssueToSyncAsync passes
                 ' this value straight to GetToSyncAsync.
@@ -330,7 +366,7 @@ left join tblContact CA on CA.ZendevioContactID=[tblIssue].AllocatedToZendevioID
     End Function
     Public Async Function GetIssueByIssueStatusAsync(ByVal IssueStatus As String, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of IssueModel))
 
-        Dim QueryString As String = String.Format("IssueStatus={0}", IssueStatus)
+        Dim QueryString As String = String.Format("IssueStatus={0}", Uri.EscapeDataString(If(IssueStatus, "")))
 
         Dim ClbkRslt = Await GetListAsync(Of IssueModel)("Issue/GetIssueByIssueStatusAsync", QueryString, UseMaster).ConfigureAwait(False)
 
@@ -584,8 +620,8 @@ left join tblContact CA on CA.ZendevioContactID=[tblIssue].AllocatedToZendevioID
                         cmdupd.Parameters.AddWithValue("@CustomerID", ProxyHelper.SetSQLiteNullable(syncIssueModel.CustomerID, "Guid"))
                         cmdupd.Parameters.AddWithValue("@RaisedByZendevioID", ProxyHelper.SetSQLiteNullable(syncIssueModel.RaisedByZendevioID, "Guid"))
                         cmdupd.Parameters.AddWithValue("@RaisedByName", syncIssueModel.RaisedByName)
-                        cmdupd.Parameters.AddWithValue("@IssueDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", syncIssueModel.IssueDateTime))
-                        cmdupd.Parameters.AddWithValue("@LastUpdateDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", syncIssueModel.LastUpdateDateTime))
+                        cmdupd.Parameters.AddWithValue("@IssueDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncIssueModel.IssueDateTime))
+                        cmdupd.Parameters.AddWithValue("@LastUpdateDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncIssueModel.LastUpdateDateTime))
                         cmdupd.Parameters.AddWithValue("@IssueStatus", syncIssueModel.IssueStatus)
                         cmdupd.Parameters.AddWithValue("@IssueSeverity", syncIssueModel.IssueSeverity.ToString)
                         cmdupd.Parameters.AddWithValue("@IssueClassification", ProxyHelper.SetSQLiteNullable(syncIssueModel.IssueClassification, "Guid"))
@@ -603,12 +639,12 @@ left join tblContact CA on CA.ZendevioContactID=[tblIssue].AllocatedToZendevioID
                         If RecordInSync Then
 
                             cmdupd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            cmdupd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
+                            cmdupd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
 
                         Else
 
-                            cmdupd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
-                            cmdupd.Parameters.AddWithValue("@LastSyncDateTime", syncIssueModel.LastSyncDateTime)
+                            cmdupd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
+                            cmdupd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncIssueModel.LastSyncDateTime))
 
                         End If
 
@@ -632,8 +668,8 @@ left join tblContact CA on CA.ZendevioContactID=[tblIssue].AllocatedToZendevioID
                         cmdadd.Parameters.AddWithValue("@CustomerID", ProxyHelper.SetSQLiteNullable(syncIssueModel.CustomerID, "Guid"))
                         cmdadd.Parameters.AddWithValue("@RaisedByZendevioID", ProxyHelper.SetSQLiteNullable(syncIssueModel.RaisedByZendevioID, "Guid"))
                         cmdadd.Parameters.AddWithValue("@RaisedByName", syncIssueModel.RaisedByName)
-                        cmdadd.Parameters.AddWithValue("@IssueDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", syncIssueModel.IssueDateTime))
-                        cmdadd.Parameters.AddWithValue("@LastUpdateDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", syncIssueModel.LastUpdateDateTime))
+                        cmdadd.Parameters.AddWithValue("@IssueDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncIssueModel.IssueDateTime))
+                        cmdadd.Parameters.AddWithValue("@LastUpdateDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncIssueModel.LastUpdateDateTime))
                         cmdadd.Parameters.AddWithValue("@IssueStatus", syncIssueModel.IssueStatus)
                         cmdadd.Parameters.AddWithValue("@IssueSeverity", syncIssueModel.IssueSeverity.ToString)
                         cmdadd.Parameters.AddWithValue("@IssueClassification", ProxyHelper.SetSQLiteNullable(syncIssueModel.IssueClassification, "Guid"))
@@ -648,12 +684,12 @@ left join tblContact CA on CA.ZendevioContactID=[tblIssue].AllocatedToZendevioID
                         If RecordInSync Then
 
                             cmdadd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            cmdadd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
+                            cmdadd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
 
                         Else
 
-                            cmdadd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
-                            cmdadd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", syncIssueModel.LastSyncDateTime))
+                            cmdadd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
+                            cmdadd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncIssueModel.LastSyncDateTime))
 
                         End If
 
