@@ -53,7 +53,7 @@ Public Class ProspectusProxy
                     If Not response.Success Then
                         replyContext.Success = False
                         replyContext.ErrorContext = response.ErrorContext
-                        Return response
+                        Return replyContext
                     End If
                 End If
 
@@ -68,19 +68,39 @@ Public Class ProspectusProxy
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim createResponse As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not createResponse.Success Then
+                    replyContext.Success = False
+                    replyContext.ErrorContext = createResponse.ErrorContext
+                    Return replyContext
+                End If
 
                 sb = New Global.System.Text.StringBuilder
                 ' The lookup by service type filters on this column.
                 sb.AppendLine("CREATE INDEX " & tn & "_ServiceType On " & tn & " (ServiceType)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                createResponse = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not createResponse.Success Then
+                    replyContext.Success = False
+                    replyContext.ErrorContext = createResponse.ErrorContext
+                    Return replyContext
+                End If
 
                 ' A version of -1 is treated as having no tblSyncTables row yet, so a row is
                 ' inserted. Any other value updates the existing row.
                 If versionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tn & "',2)")
+                    createResponse = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tn & "',2)")
+                    If Not createResponse.Success Then
+                        replyContext.Success = False
+                        replyContext.ErrorContext = createResponse.ErrorContext
+                        Return replyContext
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & tn & "'")
+                    createResponse = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & tn & "'")
+                    If Not createResponse.Success Then
+                        replyContext.Success = False
+                        replyContext.ErrorContext = createResponse.ErrorContext
+                        Return replyContext
+                    End If
                 End If
 
                 replyContext.ReplyObject = False
@@ -119,14 +139,14 @@ Public Class ProspectusProxy
 
         ' Guid interpolation uses the default hyphenated form. LanguageCode goes into the query
         ' string exactly as passed.
-        Dim cmd As String = $"CentreID={CentreID}&LanguageCode={LanguageCode}"
+        Dim cmd As String = $"CentreID={CentreID}&LanguageCode={Uri.EscapeDataString(If(LanguageCode, ""))}"
         Return Await MyBase.GetListAsync(Of Prospectus_SelectItemsByCentreModel)("Prospectus/SelectItemsByCentreAsync", cmd, UseMaster).ConfigureAwait(False)
 
     End Function
 
     Public Async Function SelectItemsBySchoolAsync(SchoolID As Guid, LanguageCode As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of Prospectus_SelectItemsBySchoolModel))
 
-        Dim cmd As String = $"SchoolID={SchoolID}&LanguageCode={LanguageCode}"
+        Dim cmd As String = $"SchoolID={SchoolID}&LanguageCode={Uri.EscapeDataString(If(LanguageCode, ""))}"
         Return Await MyBase.GetListAsync(Of Prospectus_SelectItemsBySchoolModel)("Prospectus/SelectItemsBySchoolAsync", cmd, UseMaster).ConfigureAwait(False)
 
     End Function
@@ -254,7 +274,7 @@ Public Class ProspectusProxy
                             cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncProspectusModel.LastSyncDateTime)
+                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncProspectusModel.LastSyncDateTime))
                         End If
                         Await cmdUpdate.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -278,7 +298,7 @@ Public Class ProspectusProxy
                             cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncProspectusModel.LastSyncDateTime))
                         End If
                         Await cmdInsert.ExecuteNonQueryAsync()
