@@ -59,7 +59,7 @@ Partial Public Class PupilProxy
     Public Async Function GetPupilByContactNameContactIDAsync(ContactName As String, ContactID As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of PupilModel))
         ' Both values go in one query string joined by "&" with the name first. A Nothing
         ' ContactName interpolates as empty, giving "ContactName=&ContactID=…".
-        Dim arguments As String = $"ContactName={ContactName}&ContactID={ContactID}"
+        Dim arguments As String = $"ContactName={Uri.EscapeDataString(If(ContactName, ""))}&ContactID={ContactID}"
         Return Await GetListAsync(Of PupilModel)("Pupil/GetPupilByContactNameContactIDAsync", arguments, UseMaster).ConfigureAwait(False)
     End Function
 
@@ -72,7 +72,7 @@ Partial Public Class PupilProxy
     Public Async Function GetPupilByPostCodeAsync(PostCode As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of PupilModel))
         ' A Nothing PostCode interpolates as an empty string, so the request still carries
         ' "PostCode=" with no value rather than failing here.
-        Dim arguments As String = $"PostCode={PostCode}"
+        Dim arguments As String = $"PostCode={Uri.EscapeDataString(If(PostCode, ""))}"
         Return Await GetListAsync(Of PupilModel)("Pupil/GetPupilByPostCodeAsync", arguments, UseMaster).ConfigureAwait(False)
     End Function
 
@@ -95,7 +95,7 @@ Partial Public Class PupilProxy
     ''' <returns></returns>
     Public Async Function GetPupilByTownAsync(Town As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of PupilModel))
         ' As with PostCode, a Nothing Town is sent as "Town=" with nothing after it.
-        Dim arguments As String = $"Town={Town}"
+        Dim arguments As String = $"Town={Uri.EscapeDataString(If(Town, ""))}"
         Return Await GetListAsync(Of PupilModel)("Pupil/GetPupilByTownAsync", arguments, UseMaster).ConfigureAwait(False)
     End Function
 
