@@ -15,7 +15,7 @@ Partial Public Class PupilProxy
     Public Async Function GetPupilByEmailAsync(ByVal Email As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of PupilModel))
         ' The criteria is a single "Name=value" string, and the email is inserted exactly as
         ' given. An empty email still sends "Email=".
-        Dim objCriteria As String = String.Format("Email={0}", Email)
+        Dim objCriteria As String = String.Format("Email={0}", Uri.EscapeDataString(If(Email, "")))
         ' The reply is a list, so a lookup can return no pupils or several, and callers must
         ' handle both.
         Dim objReply As ServerModelListReplyContext(Of PupilModel) = Await Me.GetListAsync(Of PupilModel)("Pupil/GetPupilByEmailAsync", objCriteria, UseMaster).ConfigureAwait(False)
@@ -30,7 +30,7 @@ Partial Public Class PupilProxy
     Public Async Function GetPupilByWorkEmailAsync(ByVal WorkEmail As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of PupilModel))
         ' This works like the email lookup but matches the work email field. It also returns a
         ' list.
-        Dim objCriteria As String = String.Format("WorkEmail={0}", WorkEmail)
+        Dim objCriteria As String = String.Format("WorkEmail={0}", Uri.EscapeDataString(If(WorkEmail, "")))
         Dim objReply As ServerModelListReplyContext(Of PupilModel) = Await Me.GetListAsync(Of PupilModel)("Pupil/GetPupilByWorkEmailAsync", objCriteria, UseMaster).ConfigureAwait(False)
         Return objReply
     End Function
