@@ -54,7 +54,7 @@ Public Class RepairerProxy
                     If Not ReplyT.Success Then
                         rtnval.Success = False
                         rtnval.ErrorContext = ReplyT.ErrorContext
-                        Return ReplyT
+                        Return rtnval
                     End If
                 End If
 
@@ -71,21 +71,41 @@ Public Class RepairerProxy
                 sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                Dim ReplyC = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not ReplyC.Success Then
+                    rtnval.Success = False
+                    rtnval.ErrorContext = ReplyC.ErrorContext
+                    Return rtnval
+                End If
 
                 sql = New Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & TableName & "_RepairerID" &
                                 " On " & TableName & " (RepairerID)")
 
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                ReplyC = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not ReplyC.Success Then
+                    rtnval.Success = False
+                    rtnval.ErrorContext = ReplyC.ErrorContext
+                    Return rtnval
+                End If
 
                 ' A stored version of -1 is treated as having no tblSyncTables row for this table,
                 ' so a row is inserted. Any other value updates the existing row to the new
                 ' version.
                 If Reply.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'" & "," & CurrentTableVersionNo.ToString & ")")
+                    ReplyC = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'" & "," & CurrentTableVersionNo.ToString & ")")
+                    If Not ReplyC.Success Then
+                        rtnval.Success = False
+                        rtnval.ErrorContext = ReplyC.ErrorContext
+                        Return rtnval
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentTableVersionNo.ToString & " where TableName = '" & TableName & "'")
+                    ReplyC = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentTableVersionNo.ToString & " where TableName = '" & TableName & "'")
+                    If Not ReplyC.Success Then
+                        rtnval.Success = False
+                        rtnval.ErrorContext = ReplyC.ErrorContext
+                        Return rtnval
+                    End If
                 End If
 
                 ' False tells the caller the table was created empty on this call. True means it
@@ -189,7 +209,7 @@ inner join tblContact on tblContact.ContactID=RepairerID"
 
     Public Async Function GetRepairerByContactNameContactIDAsync(ByVal ContactName As String, ByVal ContactID As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of RepairerModel))
 
-        Dim Parameters As String = String.Format("ContactName={0}&ContactID={1}", ContactName, ContactID)
+        Dim Parameters As String = String.Format("ContactName={0}&ContactID={1}", Uri.EscapeDataString(If(ContactName, "")), ContactID)
 
         Return Await GetListAsync(Of RepairerModel)("Repairer/GetRepairerByContactNameContactIDAsync", Parameters, UseMaster).ConfigureAwait(False)
 
@@ -197,7 +217,7 @@ inner join tblContact on tblContact.ContactID=RepairerID"
 
     Public Async Function GetRepairerByPostCodeAsync(ByVal PostCode As String, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of RepairerModel))
 
-        Dim Parameters As String = String.Format("PostCode={0}", PostCode)
+        Dim Parameters As String = String.Format("PostCode={0}", Uri.EscapeDataString(If(PostCode, "")))
 
         Return Await GetListAsync(Of RepairerModel)("Repairer/GetRepairerByPostCodeAsync", Parameters, UseMaster).ConfigureAwait(False)
 
@@ -213,7 +233,7 @@ inner join tblContact on tblContact.ContactID=RepairerID"
 
     Public Async Function GetRepairerByTownAsync(ByVal Town As String, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of RepairerModel))
 
-        Dim Parameters As String = String.Format("Town={0}", Town)
+        Dim Parameters As String = String.Format("Town={0}", Uri.EscapeDataString(If(Town, "")))
 
         Return Await GetListAsync(Of RepairerModel)("Repairer/GetRepairerByTownAsync", Parameters, UseMaster).ConfigureAwait(False)
 
@@ -221,7 +241,7 @@ inner join tblContact on tblContact.ContactID=RepairerID"
 
     Public Async Function GetRepairerByEmailAsync(ByVal Email As String, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of RepairerModel))
 
-        Dim Parameters As String = String.Format("Email={0}", Email)
+        Dim Parameters As String = String.Format("Email={0}", Uri.EscapeDataString(If(Email, "")))
 
         Return Await GetListAsync(Of RepairerModel)("Repairer/GetRepairerByEmailAsync", Parameters, UseMaster).ConfigureAwait(False)
 
@@ -229,7 +249,7 @@ inner join tblContact on tblContact.ContactID=RepairerID"
 
     Public Async Function GetRepairerByWorkEmailAsync(ByVal WorkEmail As String, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of RepairerModel))
 
-        Dim Parameters As String = String.Format("WorkEmail={0}", WorkEmail)
+        Dim Parameters As String = String.Format("WorkEmail={0}", Uri.EscapeDataString(If(WorkEmail, "")))
 
         Return Await GetListAsync(Of RepairerModel)("Repairer/GetRepairerByWorkEmailAsync", Parameters, UseMaster).ConfigureAwait(False)
 
@@ -366,7 +386,7 @@ inner join tblContact on tblContact.ContactID=RepairerID"
                             updateSQLCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             updateSQLCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            updateSQLCmd.Parameters.AddWithValue("@LastSyncDateTime", syncRepairerModel.LastSyncDateTime)
+                            updateSQLCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncRepairerModel.LastSyncDateTime))
                         End If
 
                         Await updateSQLCmd.ExecuteNonQueryAsync
@@ -388,7 +408,7 @@ inner join tblContact on tblContact.ContactID=RepairerID"
                             InsertSQLCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertSQLCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            InsertSQLCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            InsertSQLCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             InsertSQLCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncRepairerModel.LastSyncDateTime))
                         End If
 
