@@ -60,7 +60,7 @@ Inherits TortenixBaseProxy
           If Not DropTable.Success Then
             rtn.Success = False
             rtn.ErrorContext = DropTable.ErrorContext
-            Return DropTable
+            Return rtn
           End If
         End If
         sb = New StringBuilder
@@ -102,30 +102,70 @@ Inherits TortenixBaseProxy
         sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        Dim CreateTable = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        If Not CreateTable.Success Then
+          rtn.Success = False
+          rtn.ErrorContext = CreateTable.ErrorContext
+          Return rtn
+        End If
         sb = New StringBuilder
         ' One index per lookup column (type, location, group, RefID and description), matching the
         ' ResourceLookupBy methods and the server queries of the same names.
         sb.AppendLine("CREATE INDEX " & Tablename & "_ResourceType On " & Tablename & " (ResourceType)")
-        LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        CreateTable = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        If Not CreateTable.Success Then
+          rtn.Success = False
+          rtn.ErrorContext = CreateTable.ErrorContext
+          Return rtn
+        End If
         sb = New StringBuilder
         sb.AppendLine("CREATE INDEX " & Tablename & "_ResourceLocation On " & Tablename & " (ResourceLocation)")
-        LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        CreateTable = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        If Not CreateTable.Success Then
+          rtn.Success = False
+          rtn.ErrorContext = CreateTable.ErrorContext
+          Return rtn
+        End If
         sb = New StringBuilder
         sb.AppendLine("CREATE INDEX " & Tablename & "_ResourceGroup On " & Tablename & " (ResourceGroup)")
-        LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        CreateTable = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        If Not CreateTable.Success Then
+          rtn.Success = False
+          rtn.ErrorContext = CreateTable.ErrorContext
+          Return rtn
+        End If
         sb = New StringBuilder
         sb.AppendLine("CREATE INDEX " & Tablename & "_RefID On " & Tablename & " (RefID)")
-        LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        CreateTable = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        If Not CreateTable.Success Then
+          rtn.Success = False
+          rtn.ErrorContext = CreateTable.ErrorContext
+          Return rtn
+        End If
         sb = New StringBuilder
         sb.AppendLine("CREATE INDEX " & Tablename & "_ResourceDsc On " & Tablename & " (ResourceDsc)")
-        LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        CreateTable = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        If Not CreateTable.Success Then
+          rtn.Success = False
+          rtn.ErrorContext = CreateTable.ErrorContext
+          Return rtn
+        End If
         ' A stored version of -1 is taken to mean tblSyncTables has no row for this table yet, so
         ' one is inserted; any other value updates the existing row.
         If ExistingObjectVersionNo.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & Tablename & "',7)")
+          CreateTable = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & Tablename & "',7)")
+          If Not CreateTable.Success Then
+            rtn.Success = False
+            rtn.ErrorContext = CreateTable.ErrorContext
+            Return rtn
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=7 where TableName = '" & Tablename & "'")
+          CreateTable = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=7 where TableName = '" & Tablename & "'")
+          If Not CreateTable.Success Then
+            rtn.Success = False
+            rtn.ErrorContext = CreateTable.ErrorContext
+            Return rtn
+          End If
         End If
         ' False tells callers the table was just created and holds no rows; GetResourceToSyncAsync
         ' hands this flag straight to GetToSyncAsync.
@@ -262,12 +302,12 @@ left join tblResourceType on tblResourceType.ResourceType=tblResource.ResourceTy
   End Function
 
   Public Async Function GetResourceByRefIDAsync(RefID As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ResourceModel))
-    Dim ParameterString As String = String.Format("RefID={0}", RefID)
+    Dim ParameterString As String = String.Format("RefID={0}", Uri.EscapeDataString(If(RefID, "")))
     Return Await GetListAsync(Of ResourceModel)("Resource/GetResourceByRefIDAsync", ParameterString, UseMaster).ConfigureAwait(False)
   End Function
 
   Public Async Function GetResourceByResourceDscAsync(ResourceDsc As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ResourceModel))
-    Dim ParameterString As String = String.Format("ResourceDsc={0}", ResourceDsc)
+    Dim ParameterString As String = String.Format("ResourceDsc={0}", Uri.EscapeDataString(If(ResourceDsc, "")))
     Return Await GetListAsync(Of ResourceModel)("Resource/GetResourceByResourceDscAsync", ParameterString, UseMaster).ConfigureAwait(False)
   End Function
 
@@ -389,7 +429,7 @@ left join tblResourceType on tblResourceType.ResourceType=tblResource.ResourceTy
               UpdateRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
             Else
               UpdateRecord.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-              UpdateRecord.Parameters.AddWithValue("@LastSyncDateTime", syncResourceModel.LastSyncDateTime)
+              UpdateRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncResourceModel.LastSyncDateTime))
             End If
             Await UpdateRecord.ExecuteNonQueryAsync
           Catch ex As Exception
@@ -436,7 +476,7 @@ left join tblResourceType on tblResourceType.ResourceType=tblResource.ResourceTy
               InsertRecord.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
               InsertRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
             Else
-              InsertRecord.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+              InsertRecord.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
               InsertRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncResourceModel.LastSyncDateTime))
             End If
             Await InsertRecord.ExecuteNonQueryAsync
