@@ -81,7 +81,7 @@ Partial Public Class SchoolProxy
 
         ' DFENumber is a String inserted as given; Nothing formats as an empty value, giving
         ' "DFENumber=&SchoolDependantsMask=...".
-        Dim Parameters As String = String.Format("DFENumber={0}&SchoolDependantsMask={1}", DFENumber, SchoolDependantsMask)
+        Dim Parameters As String = String.Format("DFENumber={0}&SchoolDependantsMask={1}", Uri.EscapeDataString(If(DFENumber, "")), SchoolDependantsMask)
 
         Dim ret = Await GetListAsync(Of SchoolModel)("School/GetSchoolByDFENumberAsync", Parameters, UseMaster).ConfigureAwait(False)
 
