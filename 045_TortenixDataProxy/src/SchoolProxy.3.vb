@@ -11,7 +11,7 @@ Partial Public Class SchoolProxy
     ''' </summary>
     Public Async Function GetSchoolByContactNameContactIDAsync(ContactName As String, ContactID As Guid, SchoolDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of SchoolModel))
         ' Create request string
-        Dim RequestString As String = $"ContactName={ContactName}&ContactID={ContactID}&SchoolDependantsMask={SchoolDependantsMask}"
+        Dim RequestString As String = $"ContactName={Uri.EscapeDataString(If(ContactName, ""))}&ContactID={ContactID}&SchoolDependantsMask={SchoolDependantsMask}"
 
         ' Get the school list
         Dim Results = Await GetListAsync(Of SchoolModel)("School/GetSchoolByContactNameContactIDAsync", RequestString, UseMaster).ConfigureAwait(False)
@@ -26,7 +26,7 @@ Partial Public Class SchoolProxy
     ''' </summary>
     Public Async Function GetSchoolByPostCodeAsync(PostCode As String, SchoolDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of SchoolModel))
         ' Create request string
-        Dim RequestString As String = $"PostCode={PostCode}&SchoolDependantsMask={SchoolDependantsMask}"
+        Dim RequestString As String = $"PostCode={Uri.EscapeDataString(If(PostCode, ""))}&SchoolDependantsMask={SchoolDependantsMask}"
 
         ' Get the school list
         Dim Results = Await GetListAsync(Of SchoolModel)("School/GetSchoolByPostCodeAsync", RequestString, UseMaster).ConfigureAwait(False)
@@ -55,7 +55,7 @@ Partial Public Class SchoolProxy
     ''' </summary>
     Public Async Function GetSchoolByTownAsync(Town As String, SchoolDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of SchoolModel))
         ' Create request string
-        Dim RequestString As String = $"Town={Town}&SchoolDependantsMask={SchoolDependantsMask}"
+        Dim RequestString As String = $"Town={Uri.EscapeDataString(If(Town, ""))}&SchoolDependantsMask={SchoolDependantsMask}"
 
         ' Get the school list
         Dim Results = Await GetListAsync(Of SchoolModel)("School/GetSchoolByTownAsync", RequestString, UseMaster).ConfigureAwait(False)
@@ -70,7 +70,7 @@ Partial Public Class SchoolProxy
     ''' </summary>
     Public Async Function GetSchoolByEmailAsync(Email As String, SchoolDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of SchoolModel))
         ' Create request string
-        Dim RequestString As String = $"Email={Email}&SchoolDependantsMask={SchoolDependantsMask}"
+        Dim RequestString As String = $"Email={Uri.EscapeDataString(If(Email, ""))}&SchoolDependantsMask={SchoolDependantsMask}"
 
         ' Get the school list
         Dim Results = Await GetListAsync(Of SchoolModel)("School/GetSchoolByEmailAsync", RequestString, UseMaster).ConfigureAwait(False)
@@ -84,7 +84,7 @@ Partial Public Class SchoolProxy
     ''' </summary>
     Public Async Function GetSchoolByWorkEmailAsync(WorkEmail As String, SchoolDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of SchoolModel))
         ' Create request string
-        Dim RequestString As String = $"WorkEmail={WorkEmail}&SchoolDependantsMask={SchoolDependantsMask}"
+        Dim RequestString As String = $"WorkEmail={Uri.EscapeDataString(If(WorkEmail, ""))}&SchoolDependantsMask={SchoolDependantsMask}"
 
         ' Get the school list
         Dim Results = Await GetListAsync(Of SchoolModel)("School/GetSchoolByWorkEmailAsync", RequestString, UseMaster).ConfigureAwait(False)
