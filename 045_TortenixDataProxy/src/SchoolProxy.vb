@@ -83,43 +83,93 @@ Partial Public Class SchoolProxy
         SQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
 
-        LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        Dim Res2 = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        If Not Res2.Success Then
+          RetValue.Success = False
+          RetValue.ErrorContext = Res2.ErrorContext
+          Return RetValue
+        End If
 
         SQL = New Text.StringBuilder
         SQL.AppendLine("CREATE INDEX " & TableName & "_Area On " & TableName & " (Area)")
-        LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        Res2 = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        If Not Res2.Success Then
+          RetValue.Success = False
+          RetValue.ErrorContext = Res2.ErrorContext
+          Return RetValue
+        End If
 
         SQL = New Text.StringBuilder
         SQL.AppendLine("CREATE INDEX " & TableName & "_SchoolCategory On " & TableName & " (SchoolCategory)")
-        LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        Res2 = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        If Not Res2.Success Then
+          RetValue.Success = False
+          RetValue.ErrorContext = Res2.ErrorContext
+          Return RetValue
+        End If
 
         SQL = New Text.StringBuilder
         SQL.AppendLine("CREATE INDEX " & TableName & "_SchoolType On " & TableName & " (SchoolType)")
-        LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        Res2 = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        If Not Res2.Success Then
+          RetValue.Success = False
+          RetValue.ErrorContext = Res2.ErrorContext
+          Return RetValue
+        End If
 
         SQL = New Text.StringBuilder
         SQL.AppendLine("CREATE INDEX " & TableName & "_LocalAuthority On " & TableName & " (LocalAuthority)")
-        LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        Res2 = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        If Not Res2.Success Then
+          RetValue.Success = False
+          RetValue.ErrorContext = Res2.ErrorContext
+          Return RetValue
+        End If
 
         SQL = New Text.StringBuilder
         SQL.AppendLine("CREATE INDEX " & TableName & "_SchoolID On " & TableName & " (SchoolID)")
-        LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        Res2 = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        If Not Res2.Success Then
+          RetValue.Success = False
+          RetValue.ErrorContext = Res2.ErrorContext
+          Return RetValue
+        End If
 
         SQL = New Text.StringBuilder
         SQL.AppendLine("CREATE INDEX " & TableName & "_Ward On " & TableName & " (Ward)")
-        LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        Res2 = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        If Not Res2.Success Then
+          RetValue.Success = False
+          RetValue.ErrorContext = Res2.ErrorContext
+          Return RetValue
+        End If
 
         SQL = New Text.StringBuilder
         SQL.AppendLine("CREATE INDEX " & TableName & "_DFENumber On " & TableName & " (DFENumber)")
-        LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        Res2 = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        If Not Res2.Success Then
+          RetValue.Success = False
+          RetValue.ErrorContext = Res2.ErrorContext
+          Return RetValue
+        End If
 
         ' A version of -1 means tblSyncTables has no row for this table, so a row is inserted
         ' instead of updated.
         If GetVersion.ReplyObject = -1 Then
           'Should only happen when building the database for the first time or the item does not exist in SyncTable
-          LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{TableName}',{VersionNo.ToString})")
+          Res2 = LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{TableName}',{VersionNo.ToString})")
+          If Not Res2.Success Then
+            RetValue.Success = False
+            RetValue.ErrorContext = Res2.ErrorContext
+            Return RetValue
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={VersionNo.ToString} where TableName = '{TableName}'")
+          Res2 = LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={VersionNo.ToString} where TableName = '{TableName}'")
+          If Not Res2.Success Then
+            RetValue.Success = False
+            RetValue.ErrorContext = Res2.ErrorContext
+            Return RetValue
+          End If
         End If
 
         RetValue.ReplyObject = False
@@ -220,7 +270,7 @@ Partial Public Class SchoolProxy
   Public Async Function FindSchoolsAsync(LikeTown As String, LikeName As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of Models.School_FindSchoolsModel))
     ' Town and name are placed into the query string as given, e.g. LikeTown=Brigg and
     ' LikeName=Brigg give "LikeTown=Brigg&LikeName=Brigg".
-    Dim QueryString As String = $"LikeTown={LikeTown}&LikeName={LikeName}"
+    Dim QueryString As String = $"LikeTown={Uri.EscapeDataString(If(LikeTown, ""))}&LikeName={Uri.EscapeDataString(If(LikeName, ""))}"
     ' ConfigureAwait(False) resumes off the caller's synchronization context, so a caller that
     ' blocks on the task does not deadlock a UI thread.
     Dim RetValue = Await Me.GetListAsync(Of Models.School_FindSchoolsModel)("School/FindSchoolsAsync", QueryString, UseMaster).ConfigureAwait(False)
