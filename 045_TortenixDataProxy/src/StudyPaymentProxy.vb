@@ -92,7 +92,7 @@ Public Class StudyPaymentProxy
                                                          Optional UseMaster As Boolean = False) _
       As Task(Of ServerModelListReplyContext(Of StudyPaymentModel))
 
-        Dim args = String.Format("PaymentTransactionRef={0}", PaymentTransactionRef)
+        Dim args = String.Format("PaymentTransactionRef={0}", Uri.EscapeDataString(If(PaymentTransactionRef, "")))
 
         Return Await Me.GetListAsync(Of StudyPaymentModel)("StudyPayment/GetStudyPaymentByPaymentTransactionRefAsync", args, UseMaster).ConfigureAwait(False)
     End Function
