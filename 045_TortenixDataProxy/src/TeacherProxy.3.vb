@@ -19,7 +19,7 @@ Partial Public Class TeacherProxy
 	Public Async Function GetTeacherByPayReferenceAsync(PayReference As String, TeacherDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of TeacherModel))
 		Dim Result As ServerModelListReplyContext(Of TeacherModel)
 		Dim request As String
-		request = $"PayReference={PayReference}&TeacherDependantsMask={TeacherDependantsMask}"
+		request = $"PayReference={Uri.EscapeDataString(If(PayReference, ""))}&TeacherDependantsMask={TeacherDependantsMask}"
 		' ConfigureAwait(False) lets the rest of this method run off the caller's context, so
 		' a caller that blocks on the task does not deadlock. The route text must match the
 		' server's action, not this method's name.
@@ -31,7 +31,7 @@ Partial Public Class TeacherProxy
 		Dim Result As ServerModelListReplyContext(Of TeacherModel)
 		Dim request As String
 		' A Guid is interpolated in its 36-character hyphenated form.
-		request = $"ContactName={ContactName}&ContactID={ContactID}&TeacherDependantsMask={TeacherDependantsMask}"
+		request = $"ContactName={Uri.EscapeDataString(If(ContactName, ""))}&ContactID={ContactID}&TeacherDependantsMask={TeacherDependantsMask}"
 		Result = Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByContactNameContactIDAsync", request, UseMaster).ConfigureAwait(False)
 		Return Result
 	End Function
@@ -39,7 +39,7 @@ Partial Public Class TeacherProxy
 	Public Async Function GetTeacherByPostCodeAsync(PostCode As String, TeacherDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of TeacherModel))
 		Dim Result As ServerModelListReplyContext(Of TeacherModel)
 		Dim request As String
-		request = $"PostCode={PostCode}&TeacherDependantsMask={TeacherDependantsMask}"
+		request = $"PostCode={Uri.EscapeDataString(If(PostCode, ""))}&TeacherDependantsMask={TeacherDependantsMask}"
 		Result = Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByPostCodeAsync", request, UseMaster).ConfigureAwait(False)
 		Return Result
 	End Function
@@ -57,7 +57,7 @@ Partial Public Class TeacherProxy
 	Public Async Function GetTeacherByTownAsync(Town As String, TeacherDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of TeacherModel))
 		Dim Result As ServerModelListReplyContext(Of TeacherModel)
 		Dim request As String
-		request = $"Town={Town}&TeacherDependantsMask={TeacherDependantsMask}"
+		request = $"Town={Uri.EscapeDataString(If(Town, ""))}&TeacherDependantsMask={TeacherDependantsMask}"
 		Result = Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByTownAsync", request, UseMaster).ConfigureAwait(False)
 		Return Result
 	End Function
@@ -65,7 +65,7 @@ Partial Public Class TeacherProxy
 	Public Async Function GetTeacherByEmailAsync(Email As String, TeacherDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of TeacherModel))
 		Dim Result As ServerModelListReplyContext(Of TeacherModel)
 		Dim request As String
-		request = $"Email={Email}&TeacherDependantsMask={TeacherDependantsMask}"
+		request = $"Email={Uri.EscapeDataString(If(Email, ""))}&TeacherDependantsMask={TeacherDependantsMask}"
 		Result = Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByEmailAsync", request, UseMaster).ConfigureAwait(False)
 		Return Result
 	End Function
