@@ -10,7 +10,7 @@ Partial Public Class TeacherProxy
   Public Async Function GetTeacherByWorkEmailAsync(ByVal WorkEmail As String, ByVal TeacherDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of TeacherModel))
 
 
-    Dim Parameter As String = String.Format("WorkEmail={0}&TeacherDependantsMask={1}", WorkEmail, TeacherDependantsMask)
+    Dim Parameter As String = String.Format("WorkEmail={0}&TeacherDependantsMask={1}", Uri.EscapeDataString(If(WorkEmail, "")), TeacherDependantsMask)
 
     Return Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByWorkEmailAsync", Parameter, UseMaster).ConfigureAwait(False)
 
