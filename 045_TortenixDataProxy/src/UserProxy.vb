@@ -64,7 +64,7 @@ Public Class UserProxy
                     If Not sResponse.Success Then
                         ReplyContext.Success = False
                         ReplyContext.ErrorContext = sResponse.ErrorContext
-                        Return sResponse
+                        Return ReplyContext
                     End If
                 End If
 
@@ -79,18 +79,38 @@ Public Class UserProxy
                 s.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 s.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 s.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(s.ToString)
+                Dim sCreateResponse = LocalDatabase.ExecuteLocalSQL(s.ToString)
+                If Not sCreateResponse.Success Then
+                    ReplyContext.Success = False
+                    ReplyContext.ErrorContext = sCreateResponse.ErrorContext
+                    Return ReplyContext
+                End If
 
                 s = New Text.StringBuilder
                 s.AppendLine($"CREATE INDEX {DataObjectName}_UserID On {DataObjectName} (UserID)")
-                LocalDatabase.ExecuteLocalSQL(s.ToString)
+                sCreateResponse = LocalDatabase.ExecuteLocalSQL(s.ToString)
+                If Not sCreateResponse.Success Then
+                    ReplyContext.Success = False
+                    ReplyContext.ErrorContext = sCreateResponse.ErrorContext
+                    Return ReplyContext
+                End If
 
                 ' A version of -1 is treated as "tblSyncTables has no row for this table", so a
                 ' row is inserted. Any other value updates the existing row to the new level.
                 If VersionResponse.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{DataObjectName}',{iSchemaLevel})")
+                    sCreateResponse = LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{DataObjectName}',{iSchemaLevel})")
+                    If Not sCreateResponse.Success Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = sCreateResponse.ErrorContext
+                        Return ReplyContext
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={iSchemaLevel} where TableName = '{DataObjectName}'")
+                    sCreateResponse = LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={iSchemaLevel} where TableName = '{DataObjectName}'")
+                    If Not sCreateResponse.Success Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = sCreateResponse.ErrorContext
+                        Return ReplyContext
+                    End If
                 End If
                 ' Tells callers the table is empty and new, as opposed to kept with its existing
                 ' rows.
@@ -98,7 +118,7 @@ Public Class UserProxy
             End If
 
             ' Reached only when every step above finished without an early return, so a failed
-            ' version check, existence check or drop is retried on the next call.
+            ' version check, existence check, drop or create is retried on the next call.
             LocalDatabase.ValidatedObjectList.Add(DataObjectName)
         End If
 
@@ -187,13 +207,13 @@ Public Class UserProxy
 
 
     Public Async Function GetUserByContactNameContactIDAsync(ByVal ContactName As String, ByVal ContactID As Guid, ByVal UserDependantsMask As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of UserModel))
-        Dim URL = String.Format("ContactName={0}&ContactID={1}&UserDependantsMask={2}", ContactName, ContactID, UserDependantsMask)
+        Dim URL = String.Format("ContactName={0}&ContactID={1}&UserDependantsMask={2}", Uri.EscapeDataString(If(ContactName, "")), ContactID, UserDependantsMask)
         Return Await Me.GetListAsync(Of UserModel)("User/GetUserByContactNameContactIDAsync", URL, UseMaster).ConfigureAwait(False)
     End Function
 
 
     Public Async Function GetUserByPostCodeAsync(ByVal PostCode As String, ByVal UserDependantsMask As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of UserModel))
-        Dim URL = String.Format("PostCode={0}&UserDependantsMask={1}", PostCode, UserDependantsMask)
+        Dim URL = String.Format("PostCode={0}&UserDependantsMask={1}", Uri.EscapeDataString(If(PostCode, "")), UserDependantsMask)
         Return Await Me.GetListAsync(Of UserModel)("User/GetUserByPostCodeAsync", URL, UseMaster).ConfigureAwait(False)
     End Function
 
@@ -204,18 +224,18 @@ Public Class UserProxy
 
 
     Public Async Function GetUserByTownAsync(ByVal Town As String, ByVal UserDependantsMask As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of UserModel))
-        Dim URL = String.Format("Town={0}&UserDependantsMask={1}", Town, UserDependantsMask)
+        Dim URL = String.Format("Town={0}&UserDependantsMask={1}", Uri.EscapeDataString(If(Town, "")), UserDependantsMask)
         Return Await Me.GetListAsync(Of UserModel)("User/GetUserByTownAsync", URL, UseMaster).ConfigureAwait(False)
     End Function
 
 
     Public Async Function GetUserByEmailAsync(ByVal Email As String, ByVal UserDependantsMask As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of UserModel))
-        Dim URL = String.Format("Email={0}&UserDependantsMask={1}", Email, UserDependantsMask)
+        Dim URL = String.Format("Email={0}&UserDependantsMask={1}", Uri.EscapeDataString(If(Email, "")), UserDependantsMask)
         Return Await Me.GetListAsync(Of UserModel)("User/GetUserByEmailAsync", URL, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetUserByWorkEmailAsync(ByVal WorkEmail As String, ByVal UserDependantsMask As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of UserModel))
-        Dim URL = String.Format("WorkEmail={0}&UserDependantsMask={1}", WorkEmail, UserDependantsMask)
+        Dim URL = String.Format("WorkEmail={0}&UserDependantsMask={1}", Uri.EscapeDataString(If(WorkEmail, "")), UserDependantsMask)
         Return Await Me.GetListAsync(Of UserModel)("User/GetUserByWorkEmailAsync", URL, UseMaster).ConfigureAwait(False)
     End Function
 
@@ -346,7 +366,7 @@ Public Class UserProxy
                         updCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                     Else
                         updCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-                        updCmd.Parameters.AddWithValue("@LastSyncDateTime", syncUserModel.LastSyncDateTime)
+                        updCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{syncUserModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                     End If
 
                     Await updCmd.ExecuteNonQueryAsync()
