@@ -76,30 +76,65 @@ Public Class DLRefundProxy
                 ' locally carry the time of the change.
                 sbSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sbSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                Dim CRC As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If CRC.Success = False Then
+                    ValidateLocalTable.Success = False
+                    ValidateLocalTable.ErrorContext = CRC.ErrorContext
+                    Exit Function
+                End If
 
                 sbSQL = New Text.StringBuilder()
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_AuthorisedBy On " & TableName & " (AuthorisedBy)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                CRC = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If CRC.Success = False Then
+                    ValidateLocalTable.Success = False
+                    ValidateLocalTable.ErrorContext = CRC.ErrorContext
+                    Exit Function
+                End If
 
                 sbSQL = New Text.StringBuilder()
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_CreatedBy On " & TableName & " (CreatedBy)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                CRC = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If CRC.Success = False Then
+                    ValidateLocalTable.Success = False
+                    ValidateLocalTable.ErrorContext = CRC.ErrorContext
+                    Exit Function
+                End If
 
                 sbSQL = New Text.StringBuilder()
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_InvoiceTransID On " & TableName & " (InvoiceTransID)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                CRC = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If CRC.Success = False Then
+                    ValidateLocalTable.Success = False
+                    ValidateLocalTable.ErrorContext = CRC.ErrorContext
+                    Exit Function
+                End If
 
                 sbSQL = New Text.StringBuilder()
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Debtor On " & TableName & " (Debtor)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                CRC = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If CRC.Success = False Then
+                    ValidateLocalTable.Success = False
+                    ValidateLocalTable.ErrorContext = CRC.ErrorContext
+                    Exit Function
+                End If
 
                 ' A version of -1 is handled as there being no row for this table in
                 ' tblSyncTables yet, so one is inserted instead of updated.
                 If VRC.ReplyObject = (-1) Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CorrectVersionNo.ToString & ")")
+                    CRC = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CorrectVersionNo.ToString & ")")
+                    If CRC.Success = False Then
+                        ValidateLocalTable.Success = False
+                        ValidateLocalTable.ErrorContext = CRC.ErrorContext
+                        Exit Function
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CorrectVersionNo.ToString & " where TableName = '" & TableName & "'")
+                    CRC = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CorrectVersionNo.ToString & " where TableName = '" & TableName & "'")
+                    If CRC.Success = False Then
+                        ValidateLocalTable.Success = False
+                        ValidateLocalTable.ErrorContext = CRC.ErrorContext
+                        Exit Function
+                    End If
                 End If
                 ' False tells callers such as GetDLRefundToSyncAsync that the table was just
                 ' created and holds no rows.
@@ -291,7 +326,7 @@ Public Class DLRefundProxy
                             scmdU.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             scmdU.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            scmdU.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                            scmdU.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await scmdU.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -319,7 +354,7 @@ Public Class DLRefundProxy
                             scmdA.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             scmdA.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            scmdA.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            scmdA.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             scmdA.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await scmdA.ExecuteNonQueryAsync
@@ -688,7 +723,7 @@ Public Class DLRefundProxy
               vbTab & "inner join tblDLInvoice on tblDLInvoice.TransID = tblDLRefund.InvoiceTransID " &
               vbTab & "inner join tblDLInvoiceLine on tblDLInvoiceLine.TransID = tblDLInvoice.TransID " &
               vbTab & "Inner join tblContact on tblDLInvoice.Debtor=tblContact.ContactID " &
-              vbTab & "where tblDLRefund.Status='P'  "
+              vbTab & "where tblDLRefund.Status='P' and tblDLRefund.RecordDeleted = 0 "
         Using scmd As New SqliteCommand(SQLSelect, LocalDatabase.LocalDatabaseConnection)
             Try
                 scmd.CommandType = CommandType.Text
@@ -726,7 +761,7 @@ Public Class DLRefundProxy
               vbTab & "inner join tblDLInvoice on tblDLInvoice.TransID = tblDLRefund.InvoiceTransID " &
               vbTab & "inner join tblDLInvoiceLine on tblDLInvoiceLine.TransID = tblDLInvoice.TransID " &
               vbTab & "Inner join tblContact on tblDLInvoice.Debtor=tblContact.ContactID " &
-              vbTab & "where tblDLRefund.Status='P'  "
+              vbTab & "where tblDLRefund.Status='P' and tblDLRefund.RecordDeleted = 0 "
         Using scmd As New SqliteCommand(SQLSelect, LocalDatabase.LocalDatabaseConnection)
             Try
                 scmd.CommandType = CommandType.Text
