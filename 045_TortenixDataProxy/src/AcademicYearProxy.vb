@@ -40,7 +40,7 @@ Public Class AcademicYearProxy
                     If Not res2.Success Then
                         ret.Success = False
                         ret.ErrorContext = res2.ErrorContext
-                        Return res2
+                        Return ret
                     End If
                 End If
                 Dim sql1 As New System.Text.StringBuilder()
@@ -55,14 +55,34 @@ Public Class AcademicYearProxy
                 sql1.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sql1.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sql1.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sql1.ToString())
+                Dim res3 As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql1.ToString())
+                If Not res3.Success Then
+                    ret.Success = False
+                    ret.ErrorContext = res3.ErrorContext
+                    Return ret
+                End If
                 sql1 = New System.Text.StringBuilder()
                 sql1.AppendLine("CREATE INDEX " & ValidationKey & "_AcademicYearNo On " & ValidationKey & " (AcademicYearNo)")
-                LocalDatabase.ExecuteLocalSQL(sql1.ToString())
+                res3 = LocalDatabase.ExecuteLocalSQL(sql1.ToString())
+                If Not res3.Success Then
+                    ret.Success = False
+                    ret.ErrorContext = res3.ErrorContext
+                    Return ret
+                End If
                 If ro.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ValidationKey & "',4)")
+                    res3 = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ValidationKey & "',4)")
+                    If Not res3.Success Then
+                        ret.Success = False
+                        ret.ErrorContext = res3.ErrorContext
+                        Return ret
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=4 where TableName = '" & ValidationKey & "'")
+                    res3 = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=4 where TableName = '" & ValidationKey & "'")
+                    If Not res3.Success Then
+                        ret.Success = False
+                        ret.ErrorContext = res3.ErrorContext
+                        Return ret
+                    End If
                 End If
                 ret.ReplyObject = False
             End If
@@ -185,7 +205,7 @@ Public Class AcademicYearProxy
                         cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now()))
                     Else
                         cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                        cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", SyncRec.LastSyncDateTime)
+                        cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", SyncRec.LastSyncDateTime))
                     End If
                     Try
                         Await cmdUpdate.ExecuteNonQueryAsync
@@ -208,7 +228,7 @@ Public Class AcademicYearProxy
                         cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now()))
                     Else
-                        cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                        cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}",SyncRec.LastSyncDateTime))
                     End If
                     Try
