@@ -46,7 +46,7 @@ Inherits TortenixBaseProxy
                         If DropRP.Success = False Then
                             rp.Success = False
                             rp.ErrorContext = DropRP.ErrorContext
-                            Return DropRP
+                            Return rp
                         End If
                     End If
                     Dim sb As New Text.StringBuilder
@@ -71,18 +71,38 @@ Inherits TortenixBaseProxy
                     ' value marks a local change.
                     sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                     sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                    LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                    Dim CreateRP As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                    If CreateRP.Success = False Then
+                        rp.Success = False
+                        rp.ErrorContext = CreateRP.ErrorContext
+                        Return rp
+                    End If
                     sb = New Text.StringBuilder
                     ' Supports the AcademicYear filter used by
                     ' AcademicYearTermLookupByAcademicYearAsync.
                     sb.AppendLine("CREATE INDEX " & cTable & "_AcademicYear On " & cTable & " (AcademicYear)")
-                    LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                    CreateRP = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                    If CreateRP.Success = False Then
+                        rp.Success = False
+                        rp.ErrorContext = CreateRP.ErrorContext
+                        Return rp
+                    End If
                     ' A version of -1 is treated as having no tblSyncTables row, so one is
                     ' inserted; any other value updates the existing row.
                     If TableRP.ReplyObject = -1 Then
-                        LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & cTable & "',2)")
+                        CreateRP = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & cTable & "',2)")
+                        If CreateRP.Success = False Then
+                            rp.Success = False
+                            rp.ErrorContext = CreateRP.ErrorContext
+                            Return rp
+                        End If
                     Else
-                        LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & cTable & "'")
+                        CreateRP = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & cTable & "'")
+                        If CreateRP.Success = False Then
+                            rp.Success = False
+                            rp.ErrorContext = CreateRP.ErrorContext
+                            Return rp
+                        End If
                     End If
                     ' False tells callers the table was just created and is empty.
                     ' GetAcademicYearTermToSyncAsync passes this flag on to GetToSyncAsync.
@@ -258,7 +278,7 @@ Public Async Function UpdateAcademicYearTermListToSyncAsync(ByVal RecordInSync A
                         UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                     Else
                         UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                        UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                        UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                     End If
                     Await UpdateCmd.ExecuteNonQueryAsync
                 Catch ex As Exception
@@ -285,7 +305,7 @@ Public Async Function UpdateAcademicYearTermListToSyncAsync(ByVal RecordInSync A
                         InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                     Else
-                        InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                        InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                     End If
                     Await InsertCmd.ExecuteNonQueryAsync
