@@ -55,7 +55,7 @@ Public Class ActivityCategoryProxy
                 If DropTableReplyContext.Success = False Then
                     replyContext.Success = False
                     replyContext.ErrorContext = DropTableReplyContext.ErrorContext
-                    Return DropTableReplyContext
+                    Return replyContext
                 End If
 
             End If
@@ -70,12 +70,27 @@ Public Class ActivityCategoryProxy
             sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            Dim CreateTableReplyContext As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If CreateTableReplyContext.Success = False Then
+                replyContext.Success = False
+                replyContext.ErrorContext = CreateTableReplyContext.ErrorContext
+                Return replyContext
+            End If
 
             If TableVersionReplyContext.ReplyObject = -1 Then
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                CreateTableReplyContext = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                If CreateTableReplyContext.Success = False Then
+                    replyContext.Success = False
+                    replyContext.ErrorContext = CreateTableReplyContext.ErrorContext
+                    Return replyContext
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                CreateTableReplyContext = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                If CreateTableReplyContext.Success = False Then
+                    replyContext.Success = False
+                    replyContext.ErrorContext = CreateTableReplyContext.ErrorContext
+                    Return replyContext
+                End If
             End If
 
             replyContext.ReplyObject = False
@@ -253,7 +268,7 @@ Public Class ActivityCategoryProxy
                             UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", syncActivityCategoryModel.LastSyncDateTime)
+                            UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncActivityCategoryModel.LastSyncDateTime))
                         End If
 
                         Await UpdateCmd.ExecuteNonQueryAsync()
@@ -275,7 +290,7 @@ Public Class ActivityCategoryProxy
                             InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
                             InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncActivityCategoryModel.LastSyncDateTime))
                         End If
 
