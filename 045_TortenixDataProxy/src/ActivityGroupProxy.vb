@@ -53,7 +53,7 @@ Public Class ActivityGroupProxy : Inherits TortenixBaseProxy
                         If Not sr.Success Then
                             src.Success = False
                             src.ErrorContext = sr.ErrorContext
-                            Return sr
+                            Return src
                         End If
                     End If
                     Dim TableCreateSQL As New StringBuilder
@@ -66,16 +66,36 @@ Public Class ActivityGroupProxy : Inherits TortenixBaseProxy
                     TableCreateSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                     TableCreateSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                     TableCreateSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                    LocalDatabase.ExecuteLocalSQL(TableCreateSQL.ToString)
+                    Dim cr As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(TableCreateSQL.ToString)
+                    If Not cr.Success Then
+                        src.Success = False
+                        src.ErrorContext = cr.ErrorContext
+                        Return src
+                    End If
                     TableCreateSQL = New StringBuilder
                     TableCreateSQL.AppendLine("CREATE INDEX " & TableName & "_ActivityGroup On " & TableName & " (ActivityGroup)")
-                    LocalDatabase.ExecuteLocalSQL(TableCreateSQL.ToString)
+                    cr = LocalDatabase.ExecuteLocalSQL(TableCreateSQL.ToString)
+                    If Not cr.Success Then
+                        src.Success = False
+                        src.ErrorContext = cr.ErrorContext
+                        Return src
+                    End If
                     ' A version of -1 means tblSyncTables has no row for this table yet, so one is
                     ' inserted instead of updated.
                     If srLocalVersionNo.ReplyObject = -1 Then
-                        LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & tableVersionNo & ")")
+                        cr = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & tableVersionNo & ")")
+                        If Not cr.Success Then
+                            src.Success = False
+                            src.ErrorContext = cr.ErrorContext
+                            Return src
+                        End If
                     Else
-                        LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & tableVersionNo & " where TableName = '" & TableName & "'")
+                        cr = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & tableVersionNo & " where TableName = '" & TableName & "'")
+                        If Not cr.Success Then
+                            src.Success = False
+                            src.ErrorContext = cr.ErrorContext
+                            Return src
+                        End If
                     End If
                     ' Tells GetToSyncAsync that the local copy is empty or new.
                     src.ReplyObject = False
@@ -205,7 +225,7 @@ Public Class ActivityGroupProxy : Inherits TortenixBaseProxy
                             UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             ' When the record is not in sync, the item's own LastSyncDateTime is
                             ' kept, so the time of the last real sync is not lost.
-                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", item.LastSyncDateTime)
+                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", item.LastSyncDateTime))
                         End If
                         Await UpdateCommand.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -226,7 +246,7 @@ Public Class ActivityGroupProxy : Inherits TortenixBaseProxy
                             InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", item.LastSyncDateTime))
                         End If
                         Await InsertCommand.ExecuteNonQueryAsync
