@@ -96,7 +96,7 @@ Partial Public Class ActivityLevelProxy
                             SqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         Else
                             SqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-                            SqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncActivityLevelModel.LastSyncDateTime)
+                            SqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{syncActivityLevelModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
 
                         Await SqlUpdate.ExecuteNonQueryAsync
@@ -118,7 +118,7 @@ Partial Public Class ActivityLevelProxy
                             SqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             SqlInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         Else
-                            SqlInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            SqlInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                             SqlInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{syncActivityLevelModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
 
