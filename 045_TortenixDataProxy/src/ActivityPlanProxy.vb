@@ -87,38 +87,83 @@ Public Class ActivityPlanProxy
         sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-				LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				Dim CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				If Not CreateReply.Success Then
+					ret.Success = False
+					ret.ErrorContext = CreateReply.ErrorContext
+					Return ret
+				End If
 
  				sql = new StringBuilder
 				sql.AppendLine("CREATE INDEX " & TableName & "_VenueID On " & TableName & " (VenueID)")
-				LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				If Not CreateReply.Success Then
+					ret.Success = False
+					ret.ErrorContext = CreateReply.ErrorContext
+					Return ret
+				End If
 
  				sql = new StringBuilder
 				sql.AppendLine("CREATE INDEX " & TableName & "_ServiceType On " & TableName & " (ServiceType)")
-				LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				If Not CreateReply.Success Then
+					ret.Success = False
+					ret.ErrorContext = CreateReply.ErrorContext
+					Return ret
+				End If
 
  				sql = new StringBuilder
 				sql.AppendLine("CREATE INDEX " & TableName & "_Debtor On " & TableName & " (Debtor)")
-				LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				If Not CreateReply.Success Then
+					ret.Success = False
+					ret.ErrorContext = CreateReply.ErrorContext
+					Return ret
+				End If
 
  				sql = new StringBuilder
 				sql.AppendLine("CREATE INDEX " & TableName & "_PupilID On " & TableName & " (PupilID)")
-				LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				If Not CreateReply.Success Then
+					ret.Success = False
+					ret.ErrorContext = CreateReply.ErrorContext
+					Return ret
+				End If
 
  				sql = new StringBuilder
 				sql.AppendLine("CREATE INDEX " & TableName & "_GroupID On " & TableName & " (GroupID)")
-				LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				If Not CreateReply.Success Then
+					ret.Success = False
+					ret.ErrorContext = CreateReply.ErrorContext
+					Return ret
+				End If
 
  				sql = new StringBuilder
 				sql.AppendLine("CREATE INDEX " & TableName & "_Activity On " & TableName & " (Activity)")
-				LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				If Not CreateReply.Success Then
+					ret.Success = False
+					ret.ErrorContext = CreateReply.ErrorContext
+					Return ret
+				End If
 
         ' A stored version of -1 is taken to mean tblSyncTables has no row for this table yet, so
         ' one is inserted. Any other value updates the existing row.
         If TableVersionNo.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',7)")
+          CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',7)")
+          If Not CreateReply.Success Then
+            ret.Success = False
+            ret.ErrorContext = CreateReply.ErrorContext
+            Return ret
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=7 where TableName = '" & TableName & "'")
+          CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=7 where TableName = '" & TableName & "'")
+          If Not CreateReply.Success Then
+            ret.Success = False
+            ret.ErrorContext = CreateReply.ErrorContext
+            Return ret
+          End If
         End If
         ' False tells the caller the table was just created empty. GetActivityPlanToSyncAsync
         ' passes this flag on to GetToSyncAsync.
@@ -406,7 +451,7 @@ Public Class ActivityPlanProxy
               updtCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
             Else
               updtCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-              updtCMD.Parameters.AddWithValue("@LastSyncDateTime", mdl.LastSyncDateTime)
+              updtCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", mdl.LastSyncDateTime))
             End If
             Await updtCMD.ExecuteNonQueryAsync
           Catch ex As Exception
@@ -436,7 +481,7 @@ Public Class ActivityPlanProxy
               inscmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
               inscmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
             Else
-              inscmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+              inscmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
               inscmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", mdl.LastSyncDateTime))
             End If
             Await inscmd.ExecuteNonQueryAsync
