@@ -53,7 +53,7 @@ Public Class ActivityPlanTimeSpanProxy
                     If oDropSql.Success = False Then
                         oReply.Success = False
                         oReply.ErrorContext = oDropSql.ErrorContext
-                        Return oDropSql
+                        Return oReply
                     End If
                 End If
                 Dim sSQL As New Text.StringBuilder() : With sSQL
@@ -79,25 +79,55 @@ Public Class ActivityPlanTimeSpanProxy
                     .AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                     .AppendLine("  [LastSyncDateTime] [datetime] NULL)")
                 End With
-                LocalDatabase.ExecuteLocalSQL(sSQL.ToString)
+                Dim oCreateSql As Tortenix.Xperios.Core.ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sSQL.ToString)
+                If oCreateSql.Success = False Then
+                    oReply.Success = False
+                    oReply.ErrorContext = oCreateSql.ErrorContext
+                    Return oReply
+                End If
                 sSQL = New Text.StringBuilder() : With sSQL
                     .AppendLine("CREATE INDEX " & TableName & "_AcademicYear On " & TableName & " (AcademicYear)")
                 End With
-                LocalDatabase.ExecuteLocalSQL(sSQL.ToString)
+                oCreateSql = LocalDatabase.ExecuteLocalSQL(sSQL.ToString)
+                If oCreateSql.Success = False Then
+                    oReply.Success = False
+                    oReply.ErrorContext = oCreateSql.ErrorContext
+                    Return oReply
+                End If
                 sSQL = New Text.StringBuilder() : With sSQL
                     .AppendLine("CREATE INDEX " & TableName & "_ActivityRate On " & TableName & " (ActivityRate)")
                 End With
-                LocalDatabase.ExecuteLocalSQL(sSQL.ToString)
+                oCreateSql = LocalDatabase.ExecuteLocalSQL(sSQL.ToString)
+                If oCreateSql.Success = False Then
+                    oReply.Success = False
+                    oReply.ErrorContext = oCreateSql.ErrorContext
+                    Return oReply
+                End If
                 sSQL = New Text.StringBuilder() : With sSQL
                     .AppendLine("CREATE INDEX " & TableName & "_ActivityPlan On " & TableName & " (ActivityPlan)")
                 End With
-                LocalDatabase.ExecuteLocalSQL(sSQL.ToString)
+                oCreateSql = LocalDatabase.ExecuteLocalSQL(sSQL.ToString)
+                If oCreateSql.Success = False Then
+                    oReply.Success = False
+                    oReply.ErrorContext = oCreateSql.ErrorContext
+                    Return oReply
+                End If
                 ' A stored version of -1 is treated as having no tblSyncTables row for this table,
                 ' so one is inserted; any other value updates the existing row.
                 If oListReply.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & TableConstructVersionNo & ")")
+                    oCreateSql = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & TableConstructVersionNo & ")")
+                    If oCreateSql.Success = False Then
+                        oReply.Success = False
+                        oReply.ErrorContext = oCreateSql.ErrorContext
+                        Return oReply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableConstructVersionNo & " where TableName = '" & TableName & "'")
+                    oCreateSql = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableConstructVersionNo & " where TableName = '" & TableName & "'")
+                    If oCreateSql.Success = False Then
+                        oReply.Success = False
+                        oReply.ErrorContext = oCreateSql.ErrorContext
+                        Return oReply
+                    End If
                 End If
 
                 ' False tells the caller the table was just created and is empty.
@@ -316,7 +346,7 @@ Public Class ActivityPlanTimeSpanProxy
                             cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", oItem.LastSyncDateTime)
+                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", oItem.LastSyncDateTime))
                         End If
                         Await cmdUpdate.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -342,7 +372,7 @@ Public Class ActivityPlanTimeSpanProxy
                             cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", oItem.LastSyncDateTime))
                         End If
                         Await cmdInsert.ExecuteNonQueryAsync
