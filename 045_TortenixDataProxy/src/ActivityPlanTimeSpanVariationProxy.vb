@@ -44,7 +44,7 @@ Public Class ActivityPlanTimeSpanVariationProxy
                     If _DropTable.Success = False Then
                         res.Success = False
                         res.ErrorContext = _DropTable.ErrorContext
-                        Return _DropTable
+                        Return res
                     End If
                 End If
 
@@ -61,16 +61,36 @@ Public Class ActivityPlanTimeSpanVariationProxy
                 strSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 strSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 strSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(strSQL.ToString)
+                Dim _CreateTable = LocalDatabase.ExecuteLocalSQL(strSQL.ToString)
+                If _CreateTable.Success = False Then
+                    res.Success = False
+                    res.ErrorContext = _CreateTable.ErrorContext
+                    Return res
+                End If
                 strSQL = New StringBuilder
                 strSQL.AppendLine("CREATE INDEX " & strTableName & "_ActivityPlanTimeSpan On " & strTableName & " (ActivityPlanTimeSpan)")
-                LocalDatabase.ExecuteLocalSQL(strSQL.ToString)
+                _CreateTable = LocalDatabase.ExecuteLocalSQL(strSQL.ToString)
+                If _CreateTable.Success = False Then
+                    res.Success = False
+                    res.ErrorContext = _CreateTable.ErrorContext
+                    Return res
+                End If
                 ' A stored version of -1 is treated as having no tblSyncTables row, so one is
                 ' inserted. Any other value updates the existing row to version 1.
                 If _GetLocalObjectVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & strTableName & "',1)")
+                    _CreateTable = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & strTableName & "',1)")
+                    If _CreateTable.Success = False Then
+                        res.Success = False
+                        res.ErrorContext = _CreateTable.ErrorContext
+                        Return res
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & strTableName & "'")
+                    _CreateTable = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & strTableName & "'")
+                    If _CreateTable.Success = False Then
+                        res.Success = False
+                        res.ErrorContext = _CreateTable.ErrorContext
+                        Return res
+                    End If
                 End If
                 ' A rebuilt table is always empty. ReplyObject False reports this to callers such
                 ' as GetActivityPlanTimeSpanVariationToSyncAsync, which pass it on to
@@ -245,7 +265,7 @@ Public Class ActivityPlanTimeSpanVariationProxy
                                 cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             Else
                                 cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncActivityPlanTimeSpanVariationModel.LastSyncDateTime)
+                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncActivityPlanTimeSpanVariationModel.LastSyncDateTime))
                             End If
                             Await cmdUpdate.ExecuteNonQueryAsync()
                         Catch ex As Exception
@@ -266,7 +286,7 @@ Public Class ActivityPlanTimeSpanVariationProxy
                                 cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             Else
-                                cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", System.DateTime.Now)
+                                cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                                 cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncActivityPlanTimeSpanVariationModel.LastSyncDateTime))
                             End If
                             Await cmdInsert.ExecuteNonQueryAsync()
