@@ -55,7 +55,7 @@ Public Class ActivityProxy
                     If rsDrop.Success = False Then
                         rc.Success = False
                         rc.ErrorContext = rsDrop.ErrorContext
-                        Return rsDrop
+                        Return rc
                     End If
                 End If
                 Dim sb As StringBuilder
@@ -69,20 +69,45 @@ Public Class ActivityProxy
                 sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim rsCreate As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If rsCreate.Success = False Then
+                    rc.Success = False
+                    rc.ErrorContext = rsCreate.ErrorContext
+                    Return rc
+                End If
                 sb = New StringBuilder
                 sb.AppendLine("CREATE INDEX " & LocalTableName & "_DefaultSubject On " & LocalTableName & " (DefaultSubject)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                rsCreate = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If rsCreate.Success = False Then
+                    rc.Success = False
+                    rc.ErrorContext = rsCreate.ErrorContext
+                    Return rc
+                End If
                 sb = New StringBuilder
                 sb.AppendLine("CREATE INDEX " & LocalTableName & "_ActivityGroup On " & LocalTableName & " (ActivityGroup)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                rsCreate = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If rsCreate.Success = False Then
+                    rc.Success = False
+                    rc.ErrorContext = rsCreate.ErrorContext
+                    Return rc
+                End If
 
                 ' A version of -1 means tblSyncTables has no row for this table yet, so one is
                 ' inserted. Any other value updates the existing row.
                 If objectVersionNoRC.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "',5)")
+                    rsCreate = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "',5)")
+                    If rsCreate.Success = False Then
+                        rc.Success = False
+                        rc.ErrorContext = rsCreate.ErrorContext
+                        Return rc
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=5 where TableName = '" & LocalTableName & "'")
+                    rsCreate = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=5 where TableName = '" & LocalTableName & "'")
+                    If rsCreate.Success = False Then
+                        rc.Success = False
+                        rc.ErrorContext = rsCreate.ErrorContext
+                        Return rc
+                    End If
                 End If
 
                 ' False tells callers that the table has just been created and is empty.
@@ -505,7 +530,7 @@ Public Class ActivityProxy
                             cmdUpdateRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             cmdUpdateRecord.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            cmdUpdateRecord.Parameters.AddWithValue("@LastSyncDateTime", syncActivityModel.LastSyncDateTime)
+                            cmdUpdateRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncActivityModel.LastSyncDateTime))
                         End If
                         Await cmdUpdateRecord.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -527,7 +552,7 @@ Public Class ActivityProxy
                             cmdInsertRecord.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             cmdInsertRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            cmdInsertRecord.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            cmdInsertRecord.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             cmdInsertRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncActivityModel.LastSyncDateTime))
                         End If
                         Await cmdInsertRecord.ExecuteNonQueryAsync
