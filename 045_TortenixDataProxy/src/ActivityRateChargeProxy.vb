@@ -66,7 +66,7 @@ Public Class ActivityRateChargeProxy
                     If Not sqlDrop.Success Then
                         reply.Success = False
                         reply.ErrorContext = sqlDrop.ErrorContext
-                        Return sqlDrop
+                        Return reply
                     End If
                 End If
 
@@ -80,25 +80,48 @@ Public Class ActivityRateChargeProxy
                 sqlCreate.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sqlCreate.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sqlCreate.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                ' The results of the CREATE TABLE and CREATE INDEX calls are not checked. The
-                ' table name is still added to the validated list afterwards.
-                LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString())
+                Dim sqlCreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString())
+                If Not sqlCreateReply.Success Then
+                    reply.Success = False
+                    reply.ErrorContext = sqlCreateReply.ErrorContext
+                    Return reply
+                End If
 
                 'Add indexes to the basic table
                 sqlCreate = New StringBuilder
                 sqlCreate.AppendLine("CREATE INDEX " & objDbTable & "_AcademicYear On " & objDbTable & " (AcademicYear)")
-                LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString())
+                sqlCreateReply = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString())
+                If Not sqlCreateReply.Success Then
+                    reply.Success = False
+                    reply.ErrorContext = sqlCreateReply.ErrorContext
+                    Return reply
+                End If
 
                 sqlCreate = New StringBuilder
                 sqlCreate.AppendLine("CREATE INDEX " & objDbTable & "_ActivityRate On " & objDbTable & " (ActivityRate)")
-                LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString())
+                sqlCreateReply = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString())
+                If Not sqlCreateReply.Success Then
+                    reply.Success = False
+                    reply.ErrorContext = sqlCreateReply.ErrorContext
+                    Return reply
+                End If
 
                 ' A version of -1 means tblSyncTables has no row for this table yet, so one is
                 ' inserted. Otherwise the existing row gets the new version.
                 If tableVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & objDbTable & "'," & objTemplgateVersionNo & ")")
+                    sqlCreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & objDbTable & "'," & objTemplgateVersionNo & ")")
+                    If Not sqlCreateReply.Success Then
+                        reply.Success = False
+                        reply.ErrorContext = sqlCreateReply.ErrorContext
+                        Return reply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & objTemplgateVersionNo & " where TableName = '" & objDbTable & "'")
+                    sqlCreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & objTemplgateVersionNo & " where TableName = '" & objDbTable & "'")
+                    If Not sqlCreateReply.Success Then
+                        reply.Success = False
+                        reply.ErrorContext = sqlCreateReply.ErrorContext
+                        Return reply
+                    End If
                 End If
 
                 'Indicate that the database had to be structurally modified
@@ -324,7 +347,7 @@ Public Class ActivityRateChargeProxy
                             InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", syncActivityRateChargeModel.LastSyncDateTime)
+                            InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncActivityRateChargeModel.LastSyncDateTime))
                         End If
 
 
@@ -353,7 +376,7 @@ Public Class ActivityRateChargeProxy
                             UpdateInsertSQL.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             UpdateInsertSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            UpdateInsertSQL.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            UpdateInsertSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             UpdateInsertSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncActivityRateChargeModel.LastSyncDateTime))
                         End If
 
