@@ -71,13 +71,28 @@ Public Class ActivitySectionProxy
             ' written otherwise.
             Builder.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             Builder.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-            LocalDatabase.ExecuteLocalSQL(Builder.ToString)
+            Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(Builder.ToString)
+            If CreateReply.Success = False Then
+                Reply.Success = False
+                Reply.ErrorContext = CreateReply.ErrorContext
+                Return Reply
+            End If
             ' -1 is taken to mean tblSyncTables has no entry for this table yet, so a row is
             ' inserted. Any other value means the entry exists and is updated.
             If LocalTableVersionNo.ReplyObject = -1 Then
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & TableVersionNo.ToString & ")")
+                CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & TableVersionNo.ToString & ")")
+                If CreateReply.Success = False Then
+                    Reply.Success = False
+                    Reply.ErrorContext = CreateReply.ErrorContext
+                    Return Reply
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVersionNo.ToString & " where TableName = '" & TableName & "'")
+                CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVersionNo.ToString & " where TableName = '" & TableName & "'")
+                If CreateReply.Success = False Then
+                    Reply.Success = False
+                    Reply.ErrorContext = CreateReply.ErrorContext
+                    Return Reply
+                End If
             End If
             ' False tells callers the table was just built or rebuilt and holds no rows.
             ' GetActivitySectionToSyncAsync passes this flag on to GetToSyncAsync.
@@ -213,7 +228,7 @@ Public Class ActivitySectionProxy
                                 updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             Else
                                 updateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                                updateCommand.Parameters.AddWithValue("@LastSyncDateTime", syncActivitySectionModel.LastSyncDateTime)
+                                updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncActivitySectionModel.LastSyncDateTime))
                             End If
                             Await updateCommand.ExecuteNonQueryAsync
                         Catch ex As Exception
@@ -234,7 +249,7 @@ Public Class ActivitySectionProxy
                                 insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             Else
-                                insertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                insertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                                 insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncActivitySectionModel.LastSyncDateTime))
                             End If
                             Await insertCommand.ExecuteNonQueryAsync
