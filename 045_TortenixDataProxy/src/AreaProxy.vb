@@ -55,7 +55,7 @@ Public Class AreaProxy : Inherits TortenixBaseProxy
           If dropReply.Success = False Then
             theResults.Success = False
             theResults.ErrorContext = dropReply.ErrorContext
-            Return dropReply
+            Return theResults
           End If
         End If
 
@@ -68,13 +68,28 @@ Public Class AreaProxy : Inherits TortenixBaseProxy
         sSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         sSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         sSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        LocalDatabase.ExecuteLocalSQL(sSQL.ToString)
+        Dim createReply = LocalDatabase.ExecuteLocalSQL(sSQL.ToString)
+        If createReply.Success = False Then
+          theResults.Success = False
+          theResults.ErrorContext = createReply.ErrorContext
+          Return theResults
+        End If
 
         'Record entry
         If VeriReply.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & theTableName & "',1)")
+          createReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & theTableName & "',1)")
+          If createReply.Success = False Then
+            theResults.Success = False
+            theResults.ErrorContext = createReply.ErrorContext
+            Return theResults
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & theTableName & "'")
+          createReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & theTableName & "'")
+          If createReply.Success = False Then
+            theResults.Success = False
+            theResults.ErrorContext = createReply.ErrorContext
+            Return theResults
+          End If
         End If
 
         theResults.ReplyObject = False  'Tell the calling procedure that the table was created or had to be rebuilt.
@@ -269,7 +284,7 @@ Public Class AreaProxy : Inherits TortenixBaseProxy
               updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
             Else 'Keep the Record out of sync as it was
               updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-              updateCmd.Parameters.AddWithValue("@LastSyncDateTime", syncAreaModel.LastSyncDateTime)
+              updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncAreaModel.LastSyncDateTime))
             End If
 
             Await updateCmd.ExecuteNonQueryAsync()
@@ -293,7 +308,7 @@ Public Class AreaProxy : Inherits TortenixBaseProxy
               insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
               insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
             Else 'Keep the Record out of sync as it was
-              insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+              insertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
               insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncAreaModel.LastSyncDateTime))
             End If
 
