@@ -47,7 +47,7 @@ Public Class AssessmentProxy
                     If DropResponse.Success = False Then
                         ReturnResult.Success = False
                         ReturnResult.ErrorContext = DropResponse.ErrorContext
-                        Return DropResponse
+                        Return ReturnResult
                     End If
                 End If
 
@@ -62,12 +62,27 @@ Public Class AssessmentProxy
                 LocalTableSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 LocalTableSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 LocalTableSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(LocalTableSQL.ToString)
+                Dim CreateResponse = LocalDatabase.ExecuteLocalSQL(LocalTableSQL.ToString)
+                If CreateResponse.Success = False Then
+                    ReturnResult.Success = False
+                    ReturnResult.ErrorContext = CreateResponse.ErrorContext
+                    Return ReturnResult
+                End If
 
                 If LocalObjectVersionNumber = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & RequiredVersionNumber & ")")
+                    CreateResponse = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & RequiredVersionNumber & ")")
+                    If CreateResponse.Success = False Then
+                        ReturnResult.Success = False
+                        ReturnResult.ErrorContext = CreateResponse.ErrorContext
+                        Return ReturnResult
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & RequiredVersionNumber & " where TableName = '" & TableName & "'")
+                    CreateResponse = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & RequiredVersionNumber & " where TableName = '" & TableName & "'")
+                    If CreateResponse.Success = False Then
+                        ReturnResult.Success = False
+                        ReturnResult.ErrorContext = CreateResponse.ErrorContext
+                        Return ReturnResult
+                    End If
                 End If
                 ReturnResult.ReplyObject = False
             End If
@@ -184,7 +199,7 @@ Public Class AssessmentProxy
                             UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", Item.LastSyncDateTime)
+                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Item.LastSyncDateTime))
                         End If
                         Await UpdateCommand.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -206,7 +221,7 @@ Public Class AssessmentProxy
                             InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Item.LastSyncDateTime))
                         End If
                         Await InsertCommand.ExecuteNonQueryAsync
