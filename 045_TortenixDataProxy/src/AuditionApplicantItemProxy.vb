@@ -91,56 +91,111 @@ Public Class AuditionApplicantItemProxy
         sqlStatement.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         ' The builder will increment the next line Do not amend whitespace
         sqlStatement.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        Dim rvCreate As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        If Not rvCreate.Success Then
+          rvValue.Success = False
+          rvValue.ErrorContext = rvCreate.ErrorContext
+          Return rvValue
+        End If
 
 
         sqlStatement = New StringBuilder
         ' The builder will increment the next line Do not amend whitespace
         sqlStatement.AppendLine("CREATE INDEX " & tableName & "_ExamBoard On " & tableName & " (ExamBoard)")
-        LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        rvCreate = LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        If Not rvCreate.Success Then
+          rvValue.Success = False
+          rvValue.ErrorContext = rvCreate.ErrorContext
+          Return rvValue
+        End If
 
         sqlStatement = New StringBuilder
         ' The builder will increment the next line Do not amend whitespace
         sqlStatement.AppendLine("CREATE INDEX " & tableName & "_Genre On " & tableName & " (Genre)")
-        LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        rvCreate = LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        If Not rvCreate.Success Then
+          rvValue.Success = False
+          rvValue.ErrorContext = rvCreate.ErrorContext
+          Return rvValue
+        End If
 
         sqlStatement = New StringBuilder
         ' The builder will increment the next line Do not amend whitespace
         sqlStatement.AppendLine("CREATE INDEX " & tableName & "_LearningDuration On " & tableName & " (LearningDuration)")
-        LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        rvCreate = LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        If Not rvCreate.Success Then
+          rvValue.Success = False
+          rvValue.ErrorContext = rvCreate.ErrorContext
+          Return rvValue
+        End If
 
         sqlStatement = New StringBuilder
         ' The builder will increment the next line Do not amend whitespace
         sqlStatement.AppendLine("CREATE INDEX " & tableName & "_Subject On " & tableName & " (Subject)")
-        LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        rvCreate = LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        If Not rvCreate.Success Then
+          rvValue.Success = False
+          rvValue.ErrorContext = rvCreate.ErrorContext
+          Return rvValue
+        End If
 
         sqlStatement = New StringBuilder
         ' The builder will increment the next line Do not amend whitespace
         sqlStatement.AppendLine("CREATE INDEX " & tableName & "_AuditionItem On " & tableName & " (AuditionItem)")
-        LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        rvCreate = LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        If Not rvCreate.Success Then
+          rvValue.Success = False
+          rvValue.ErrorContext = rvCreate.ErrorContext
+          Return rvValue
+        End If
 
         sqlStatement = New StringBuilder
         ' The builder will increment the next line Do not amend whitespace
         sqlStatement.AppendLine("CREATE INDEX " & tableName & "_ExamBoardGradeCurrentEstimate On " & tableName & " (ExamBoardGradeCurrentEstimate)")
-        LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        rvCreate = LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        If Not rvCreate.Success Then
+          rvValue.Success = False
+          rvValue.ErrorContext = rvCreate.ErrorContext
+          Return rvValue
+        End If
 
         sqlStatement = New StringBuilder
         ' The builder will increment the next line Do not amend whitespace
         sqlStatement.AppendLine("CREATE INDEX " & tableName & "_ExamBoardGrade On " & tableName & " (ExamBoardGrade)")
-        LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        rvCreate = LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        If Not rvCreate.Success Then
+          rvValue.Success = False
+          rvValue.ErrorContext = rvCreate.ErrorContext
+          Return rvValue
+        End If
 
         sqlStatement = New StringBuilder
         ' The builder will increment the next line Do not amend whitespace
         sqlStatement.AppendLine("CREATE INDEX " & tableName & "_AuditionApplicant On " & tableName & " (AuditionApplicant)")
-        LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        rvCreate = LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        If Not rvCreate.Success Then
+          rvValue.Success = False
+          rvValue.ErrorContext = rvCreate.ErrorContext
+          Return rvValue
+        End If
 
         ' The builder will decrement the next line Do not amend whitespace
         If rvVersion.ReplyObject = -1 Then
           ' A version of -1 is treated as meaning there is no tblSyncTables row for this table
           ' yet, so one is inserted. Any other value updates the existing row.
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tableName & "'," & expectedObjectVersion & ")")
+          rvCreate = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tableName & "'," & expectedObjectVersion & ")")
+          If Not rvCreate.Success Then
+            rvValue.Success = False
+            rvValue.ErrorContext = rvCreate.ErrorContext
+            Return rvValue
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & expectedObjectVersion & " where TableName = '" & tableName & "'")
+          rvCreate = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & expectedObjectVersion & " where TableName = '" & tableName & "'")
+          If Not rvCreate.Success Then
+            rvValue.Success = False
+            rvValue.ErrorContext = rvCreate.ErrorContext
+            Return rvValue
+          End If
         End If
         ' False tells callers the table was just built and is empty.
         ' GetAuditionApplicantItemToSyncAsync passes this flag on to GetToSyncAsync.
@@ -458,7 +513,7 @@ Public Class AuditionApplicantItemProxy
             SQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
           Else
             SQLUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
-            SQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncAuditionApplicantItemModel.LastSyncDateTime)
+            SQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{syncAuditionApplicantItemModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
           End If
 
           Try
@@ -511,7 +566,7 @@ Public Class AuditionApplicantItemProxy
             SQLInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
             SQLInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
           Else
-            SQLInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+            SQLInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
             SQLInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{syncAuditionApplicantItemModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
           End If
 
