@@ -46,7 +46,7 @@ Public Class AuditionApplicantItemTimeSlotProxy
                 If Not sqlReply.Success Then
                     ServerReply.Success = False
                     ServerReply.ErrorContext = sqlReply.ErrorContext
-                    Return sqlReply
+                    Return ServerReply
                 End If
             End If
 
@@ -59,21 +59,46 @@ Public Class AuditionApplicantItemTimeSlotProxy
             sqlCreateNewTable.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
             sqlCreateNewTable.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             sqlCreateNewTable.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-            LocalDatabase.ExecuteLocalSQL(sqlCreateNewTable.ToString)
+            Dim createReply = LocalDatabase.ExecuteLocalSQL(sqlCreateNewTable.ToString)
+            If Not createReply.Success Then
+                ServerReply.Success = False
+                ServerReply.ErrorContext = createReply.ErrorContext
+                Return ServerReply
+            End If
             sqlCreateNewTable = New StringBuilder
 
             sqlCreateNewTable.AppendLine("CREATE INDEX " & LocalTableName & "_AuditionItemTimeSlot On " & LocalTableName & " (AuditionItemTimeSlot)")
-            LocalDatabase.ExecuteLocalSQL(sqlCreateNewTable.ToString)
+            createReply = LocalDatabase.ExecuteLocalSQL(sqlCreateNewTable.ToString)
+            If Not createReply.Success Then
+                ServerReply.Success = False
+                ServerReply.ErrorContext = createReply.ErrorContext
+                Return ServerReply
+            End If
             sqlCreateNewTable = New StringBuilder
 
             sqlCreateNewTable.AppendLine("CREATE INDEX " & LocalTableName & "_AuditionApplicantItem On " & LocalTableName & " (AuditionApplicantItem)")
-            LocalDatabase.ExecuteLocalSQL(sqlCreateNewTable.ToString)
+            createReply = LocalDatabase.ExecuteLocalSQL(sqlCreateNewTable.ToString)
+            If Not createReply.Success Then
+                ServerReply.Success = False
+                ServerReply.ErrorContext = createReply.ErrorContext
+                Return ServerReply
+            End If
 
             'Update the Sync table.
             If reply.ReplyObject = -1 Then
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "'," & CurrentVersionNo & ")")
+                createReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "'," & CurrentVersionNo & ")")
+                If Not createReply.Success Then
+                    ServerReply.Success = False
+                    ServerReply.ErrorContext = createReply.ErrorContext
+                    Return ServerReply
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersionNo & " where TableName = '" & LocalTableName & "'")
+                createReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersionNo & " where TableName = '" & LocalTableName & "'")
+                If Not createReply.Success Then
+                    ServerReply.Success = False
+                    ServerReply.ErrorContext = createReply.ErrorContext
+                    Return ServerReply
+                End If
             End If
 
             ServerReply.ReplyObject = False
@@ -229,7 +254,7 @@ Public Class AuditionApplicantItemTimeSlotProxy
                             updatecmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             updatecmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            updatecmd.Parameters.AddWithValue("@LastSyncDateTime", syncModel.LastSyncDateTime)
+                            updatecmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncModel.LastSyncDateTime))
                         End If
 
                         Await updatecmd.ExecuteNonQueryAsync
@@ -255,7 +280,7 @@ Public Class AuditionApplicantItemTimeSlotProxy
                             insertcmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             insertcmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            insertcmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            insertcmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             insertcmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncModel.LastSyncDateTime))
 
                         End If
