@@ -41,7 +41,7 @@ Public Class AuditionEvidenceProxy : Inherits TortenixBaseProxy
 					If TableDrop.Success = False Then
 						Reply.Success = False
 						Reply.ErrorContext = TableDrop.ErrorContext
-						Return TableDrop
+						Return Reply
 					End If
 				End If
 				Dim TableBuilder = New Text.StringBuilder
@@ -60,16 +60,36 @@ Public Class AuditionEvidenceProxy : Inherits TortenixBaseProxy
 				TableBuilder.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
 				TableBuilder.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
 				TableBuilder.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-				LocalDatabase.ExecuteLocalSQL(TableBuilder.ToString)
+				Dim TableCreate = LocalDatabase.ExecuteLocalSQL(TableBuilder.ToString)
+				If TableCreate.Success = False Then
+					Reply.Success = False
+					Reply.ErrorContext = TableCreate.ErrorContext
+					Return Reply
+				End If
 
 				TableBuilder = New Global.System.Text.StringBuilder
 				TableBuilder.AppendLine("CREATE INDEX " & TableName & "_AuditionApplicant On " & TableName & " (AuditionApplicant)")
-				LocalDatabase.ExecuteLocalSQL(TableBuilder.ToString)
+				TableCreate = LocalDatabase.ExecuteLocalSQL(TableBuilder.ToString)
+				If TableCreate.Success = False Then
+					Reply.Success = False
+					Reply.ErrorContext = TableCreate.ErrorContext
+					Return Reply
+				End If
 
 				If CurrentVersionNo.ReplyObject = -1 Then
-					LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+					TableCreate = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+					If TableCreate.Success = False Then
+						Reply.Success = False
+						Reply.ErrorContext = TableCreate.ErrorContext
+						Return Reply
+					End If
 				Else
-					LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+					TableCreate = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+					If TableCreate.Success = False Then
+						Reply.Success = False
+						Reply.ErrorContext = TableCreate.ErrorContext
+						Return Reply
+					End If
 				End If
 				Reply.ReplyObject = False
 			End If
@@ -217,7 +237,7 @@ Public Class AuditionEvidenceProxy : Inherits TortenixBaseProxy
 							UpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
 						Else
 							UpdateSQL.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-							UpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", syncAuditionEvidenceModel.LastSyncDateTime)
+							UpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{syncAuditionEvidenceModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
 						End If
 						Await UpdateSQL.ExecuteNonQueryAsync
 					Catch ex As Exception
@@ -243,7 +263,7 @@ Public Class AuditionEvidenceProxy : Inherits TortenixBaseProxy
 							InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 							InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
 						Else
-							InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+							InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
 							InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", $"{syncAuditionEvidenceModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
 						End If
 						Await InsertSQL.ExecuteNonQueryAsync
