@@ -78,7 +78,7 @@ Public Class AuditionGenreProxy
 					If (Not ops2.Success) Then
 						ServerObjectReplyContext.Success = False
 						ServerObjectReplyContext.ErrorContext = ops2.ErrorContext
-						Return ops2
+						Return ServerObjectReplyContext
 					End If
 				End If
 
@@ -92,22 +92,47 @@ Public Class AuditionGenreProxy
 				SQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
 				SQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
 				SQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-				LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+				Dim ops3 As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+				If (Not ops3.Success) Then
+					ServerObjectReplyContext.Success = False
+					ServerObjectReplyContext.ErrorContext = ops3.ErrorContext
+					Return ServerObjectReplyContext
+				End If
 
 				'Create the Indexes
 				SQL = New StringBuilder
 				SQL.AppendLine("CREATE INDEX " & table & "_Genre On " & table & " (Genre)")
-				LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+				ops3 = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+				If (Not ops3.Success) Then
+					ServerObjectReplyContext.Success = False
+					ServerObjectReplyContext.ErrorContext = ops3.ErrorContext
+					Return ServerObjectReplyContext
+				End If
 
 				SQL = New StringBuilder
 				SQL.AppendLine("CREATE INDEX " & table & "_Audition On " & table & " (Audition)")
-				LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+				ops3 = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+				If (Not ops3.Success) Then
+					ServerObjectReplyContext.Success = False
+					ServerObjectReplyContext.ErrorContext = ops3.ErrorContext
+					Return ServerObjectReplyContext
+				End If
 
 				'Update tblSyncTables
 				If (ops.ReplyObject = -1) Then
-					LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{table}',1)")
+					ops3 = LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{table}',1)")
+					If (Not ops3.Success) Then
+						ServerObjectReplyContext.Success = False
+						ServerObjectReplyContext.ErrorContext = ops3.ErrorContext
+						Return ServerObjectReplyContext
+					End If
 				Else
-					LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={ServerVersionNo} where TableName = '{table}'")
+					ops3 = LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={ServerVersionNo} where TableName = '{table}'")
+					If (Not ops3.Success) Then
+						ServerObjectReplyContext.Success = False
+						ServerObjectReplyContext.ErrorContext = ops3.ErrorContext
+						Return ServerObjectReplyContext
+					End If
 				End If
 
 				' False tells callers the table was just created or rebuilt and holds no rows.
@@ -328,7 +353,7 @@ Public Class AuditionGenreProxy
 							cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
 						Else
 							cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
-							cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncAuditionGenre.LastSyncDateTime)
+							cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{syncAuditionGenre.LastSyncDateTime:yyyy-MM-dd HH:mm}")
 						End If
 
 						Try
@@ -351,7 +376,7 @@ Public Class AuditionGenreProxy
 							cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 							cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
 						Else
-							cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+							cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
 							cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{syncAuditionGenre.LastSyncDateTime:yyyy-MM-dd HH:mm}")
 						End If
 
