@@ -48,7 +48,7 @@ Public Class AuditionItemProxy
                 If reply.Success = False Then
                     functionReturnValue.Success = False
                     functionReturnValue.ErrorContext = reply.ErrorContext
-                    Return reply
+                    Return functionReturnValue
                 End If
             End If
             Dim sb As New Text.StringBuilder
@@ -72,18 +72,38 @@ Public Class AuditionItemProxy
             sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
             sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            Dim createReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If createReply.Success = False Then
+                functionReturnValue.Success = False
+                functionReturnValue.ErrorContext = createReply.ErrorContext
+                Return functionReturnValue
+            End If
             'Add index
             sb = New Text.StringBuilder
             ' This index on Audition serves AuditionItemLookupByAuditionAsync.
             sb.AppendLine("CREATE INDEX " & TableName & "_Audition On " & TableName & " (Audition)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            createReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If createReply.Success = False Then
+                functionReturnValue.Success = False
+                functionReturnValue.ErrorContext = createReply.ErrorContext
+                Return functionReturnValue
+            End If
             ' A stored version of -1 means the table has no row in tblSyncTables yet, so one is
             ' inserted. Any other value updates the existing row.
             If vno.ReplyObject = -1 Then
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & ValidatedTableVersionNo.ToString & ")")
+                createReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & ValidatedTableVersionNo.ToString & ")")
+                If createReply.Success = False Then
+                    functionReturnValue.Success = False
+                    functionReturnValue.ErrorContext = createReply.ErrorContext
+                    Return functionReturnValue
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & ValidatedTableVersionNo.ToString & " where TableName = '" & TableName & "'")
+                createReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & ValidatedTableVersionNo.ToString & " where TableName = '" & TableName & "'")
+                If createReply.Success = False Then
+                    functionReturnValue.Success = False
+                    functionReturnValue.ErrorContext = createReply.ErrorContext
+                    Return functionReturnValue
+                End If
             End If
 
             functionReturnValue.ReplyObject = False
@@ -284,7 +304,7 @@ Public Class AuditionItemProxy
                             updatecmd.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                         Else
                             updatecmd.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
-                            updatecmd.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                            updatecmd.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
 
                         Await updatecmd.ExecuteNonQueryAsync()
@@ -318,7 +338,7 @@ Public Class AuditionItemProxy
                             insertcmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             insertcmd.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                         Else
-                            insertcmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            insertcmd.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                             insertcmd.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
 
