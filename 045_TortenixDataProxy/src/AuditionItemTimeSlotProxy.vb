@@ -78,21 +78,41 @@ Public Class AuditionItemTimeSlotProxy
                 sb_Create_SQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb_Create_SQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(sb_Create_SQL.ToString)
+                Dim CreateContext = LocalDatabase.ExecuteLocalSQL(sb_Create_SQL.ToString)
+                If CreateContext.Success = False Then
+                    ReplyContext.Success = False
+                    ReplyContext.ErrorContext = CreateContext.ErrorContext
+                    Return ReplyContext
+                End If
 
                 sb_Create_SQL = New StringBuilder
 
                 ' Supports the lookups filtered by AuditionItem.
                 sb_Create_SQL.AppendLine("CREATE INDEX " & LocalTableName & "_AuditionItem On " & LocalTableName & " (AuditionItem)")
 
-                LocalDatabase.ExecuteLocalSQL(sb_Create_SQL.ToString)
+                CreateContext = LocalDatabase.ExecuteLocalSQL(sb_Create_SQL.ToString)
+                If CreateContext.Success = False Then
+                    ReplyContext.Success = False
+                    ReplyContext.ErrorContext = CreateContext.ErrorContext
+                    Return ReplyContext
+                End If
 
                 ' A version of -1 is handled by inserting a new tblSyncTables row; any other value
                 ' updates the existing row.
                 If VersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "',1)")
+                    CreateContext = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "',1)")
+                    If CreateContext.Success = False Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = CreateContext.ErrorContext
+                        Return ReplyContext
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & LocalTableName & "'")
+                    CreateContext = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & LocalTableName & "'")
+                    If CreateContext.Success = False Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = CreateContext.ErrorContext
+                        Return ReplyContext
+                    End If
                 End If
                 ' False tells the caller the table was created empty in this call.
                 ' GetAuditionItemTimeSlotToSyncAsync passes this value on to GetToSyncAsync.
@@ -321,7 +341,7 @@ Public Class AuditionItemTimeSlotProxy
                             UpdCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             UpdCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            UpdCmd.Parameters.AddWithValue("@LastSyncDateTime", syncAuditionItemTimeSlotModel.LastSyncDateTime)
+                            UpdCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncAuditionItemTimeSlotModel.LastSyncDateTime))
                         End If
 
                         Await UpdCmd.ExecuteNonQueryAsync
@@ -344,7 +364,7 @@ Public Class AuditionItemTimeSlotProxy
                             InsCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            InsCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            InsCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             InsCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncAuditionItemTimeSlotModel.LastSyncDateTime))
                         End If
 
