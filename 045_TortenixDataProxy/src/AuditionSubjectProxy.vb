@@ -46,7 +46,7 @@ Public Class AuditionSubjectProxy
                     If Not r2.Success Then
                         objReply.Success = False
                         objReply.ErrorContext = r2.ErrorContext
-                        Return r2
+                        Return objReply
                     End If
                 End If
                 Dim objSQL As New System.Text.StringBuilder
@@ -59,19 +59,44 @@ Public Class AuditionSubjectProxy
                 objSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 objSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 objSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(objSQL.ToString)
+                Dim r3 As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(objSQL.ToString)
+                If Not r3.Success Then
+                    objReply.Success = False
+                    objReply.ErrorContext = r3.ErrorContext
+                    Return objReply
+                End If
                 objSQL = New System.Text.StringBuilder
                 objSQL.AppendLine($"CREATE INDEX {objName}_Subject On {objName} (Subject)")
-                LocalDatabase.ExecuteLocalSQL(objSQL.ToString)
+                r3 = LocalDatabase.ExecuteLocalSQL(objSQL.ToString)
+                If Not r3.Success Then
+                    objReply.Success = False
+                    objReply.ErrorContext = r3.ErrorContext
+                    Return objReply
+                End If
                 objSQL = New System.Text.StringBuilder
                 objSQL.AppendLine($"CREATE INDEX {objName}_Audition On {objName} (Audition)")
-                LocalDatabase.ExecuteLocalSQL(objSQL.ToString)
+                r3 = LocalDatabase.ExecuteLocalSQL(objSQL.ToString)
+                If Not r3.Success Then
+                    objReply.Success = False
+                    objReply.ErrorContext = r3.ErrorContext
+                    Return objReply
+                End If
                 ' A version of -1 is treated as having no row in tblSyncTables, so one is
                 ' inserted. Any other value updates the existing row.
                 If r.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{objName}',{curVersion})")
+                    r3 = LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{objName}',{curVersion})")
+                    If Not r3.Success Then
+                        objReply.Success = False
+                        objReply.ErrorContext = r3.ErrorContext
+                        Return objReply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={curVersion} where TableName = '{objName}'")
+                    r3 = LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={curVersion} where TableName = '{objName}'")
+                    If Not r3.Success Then
+                        objReply.Success = False
+                        objReply.ErrorContext = r3.ErrorContext
+                        Return objReply
+                    End If
                 End If
                 ' False tells the caller the table was just created and is empty. True means it
                 ' was already at curVersion.
@@ -259,7 +284,7 @@ Public Class AuditionSubjectProxy
                             sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         Else
                             sqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-                            sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                            sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         Await sqlUpdate.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -280,7 +305,7 @@ Public Class AuditionSubjectProxy
                             sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         Else
-                            sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                             sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         Await sqlInsert.ExecuteNonQueryAsync
