@@ -41,7 +41,7 @@ Public Class BursaryProxy
           If Not DropTableRC.Success Then
             Reply.Success = False
             Reply.ErrorContext = DropTableRC.ErrorContext
-            Return DropTableRC
+            Return Reply
           End If
         End If
 
@@ -54,12 +54,27 @@ Public Class BursaryProxy
         sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        Dim CreateTableRC As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        If Not CreateTableRC.Success Then
+          Reply.Success = False
+          Reply.ErrorContext = CreateTableRC.ErrorContext
+          Return Reply
+        End If
 
         If TableVersionNoRC.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ObjName & "',1)")
+          CreateTableRC = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ObjName & "',1)")
+          If Not CreateTableRC.Success Then
+            Reply.Success = False
+            Reply.ErrorContext = CreateTableRC.ErrorContext
+            Return Reply
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & ObjName & "'")
+          CreateTableRC = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & ObjName & "'")
+          If Not CreateTableRC.Success Then
+            Reply.Success = False
+            Reply.ErrorContext = CreateTableRC.ErrorContext
+            Return Reply
+          End If
         End If
 
         Reply.ReplyObject = False
@@ -197,7 +212,7 @@ Public Class BursaryProxy
               insertSyncSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
             Else
               insertSyncSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-              insertSyncSQL.Parameters.AddWithValue("@LastSyncDateTime", syncBursaryModel.LastSyncDateTime)
+              insertSyncSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncBursaryModel.LastSyncDateTime))
             End If
             Await insertSyncSQL.ExecuteNonQueryAsync()
           Catch ex As Exception
@@ -217,7 +232,7 @@ Public Class BursaryProxy
               InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
               InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
             Else
-              InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+              InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
               InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncBursaryModel.LastSyncDateTime))
             End If
             Await InsertSQL.ExecuteNonQueryAsync()
