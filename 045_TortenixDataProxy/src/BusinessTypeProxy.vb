@@ -32,7 +32,7 @@ Public Class BusinessTypeProxy
                     If Not DropReply.Success Then
                         RV.Success = False
                         RV.ErrorContext = DropReply.ErrorContext
-                        Return DropReply
+                        Return RV
                     End If
                 End If
                 Dim TableSQL As New Text.StringBuilder
@@ -43,11 +43,26 @@ Public Class BusinessTypeProxy
                 TableSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 TableSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 TableSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(TableSQL.ToString)
+                Dim CreateReply = LocalDatabase.ExecuteLocalSQL(TableSQL.ToString)
+                If Not CreateReply.Success Then
+                    RV.Success = False
+                    RV.ErrorContext = CreateReply.ErrorContext
+                    Return RV
+                End If
                 If SyncReply.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentVersion.ToString & ")")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentVersion.ToString & ")")
+                    If Not CreateReply.Success Then
+                        RV.Success = False
+                        RV.ErrorContext = CreateReply.ErrorContext
+                        Return RV
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersion.ToString & " where TableName = '" & TableName & "'")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersion.ToString & " where TableName = '" & TableName & "'")
+                    If Not CreateReply.Success Then
+                        RV.Success = False
+                        RV.ErrorContext = CreateReply.ErrorContext
+                        Return RV
+                    End If
                 End If
                 RV.ReplyObject = False
             End If
@@ -134,7 +149,7 @@ Public Class BusinessTypeProxy
                             UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                         Else
                             UpdateCMD.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
-                            UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", syncBusinessType.LastSyncDateTime)
+                            UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{syncBusinessType.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         Await UpdateCMD.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -153,7 +168,7 @@ Public Class BusinessTypeProxy
                             InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                         Else
-                            InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                             InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{syncBusinessType.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         Await InsertCMD.ExecuteNonQueryAsync
