@@ -47,7 +47,7 @@ Public Class CampaignProxy
           If src.Success = False Then
             scrc.Success = False
             scrc.ErrorContext = src.ErrorContext
-            Return src
+            Return scrc
           End If
         End If
 
@@ -61,11 +61,26 @@ Public Class CampaignProxy
         oSB.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         oSB.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
         Dim src3 As Xperios.Core.ServerReplyContext = LocalDatabase.ExecuteLocalSQL(oSB.ToString)
+        If src3.Success = False Then
+          scrc.Success = False
+          scrc.ErrorContext = src3.ErrorContext
+          Return scrc
+        End If
 
         If vnc.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "',2)")
+          src3 = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "',2)")
+          If src3.Success = False Then
+            scrc.Success = False
+            scrc.ErrorContext = src3.ErrorContext
+            Return scrc
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & LocalTableName & "'")
+          src3 = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & LocalTableName & "'")
+          If src3.Success = False Then
+            scrc.Success = False
+            scrc.ErrorContext = src3.ErrorContext
+            Return scrc
+          End If
         End If
 
         scrc.ReplyObject = False
@@ -202,7 +217,7 @@ Public Class CampaignProxy
               uSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
             Else
               uSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-              uSQL.Parameters.AddWithValue("@LastSyncDateTime", syncCampaignModel.LastSyncDateTime)
+              uSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncCampaignModel.LastSyncDateTime))
             End If
             Await uSQL.ExecuteNonQueryAsync()
           Catch ex As Exception
@@ -221,7 +236,7 @@ Public Class CampaignProxy
               iSQL.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
               iSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
             Else
-              iSQL.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+              iSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
               iSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncCampaignModel.LastSyncDateTime))
             End If
             Await iSQL.ExecuteNonQueryAsync()
