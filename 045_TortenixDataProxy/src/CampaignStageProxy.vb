@@ -35,7 +35,7 @@ Public Class CampaignStageProxy
           If reply.Success = False Then
             oReply.Success = False
             oReply.ErrorContext = reply.ErrorContext
-            Return reply
+            Return oReply
           End If
         End If
         Dim sb As New System.Text.StringBuilder
@@ -49,13 +49,33 @@ Public Class CampaignStageProxy
         sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
         Dim res = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        If res.Success = False Then
+          oReply.Success = False
+          oReply.ErrorContext = res.ErrorContext
+          Return oReply
+        End If
         sb = New System.Text.StringBuilder
         sb.AppendLine("CREATE INDEX " & sTableName & "_Campaign On " & sTableName & " (Campaign)")
         res = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        If res.Success = False Then
+          oReply.Success = False
+          oReply.ErrorContext = res.ErrorContext
+          Return oReply
+        End If
         If sReply.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sTableName & "',3)")
+          res = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sTableName & "',3)")
+          If res.Success = False Then
+            oReply.Success = False
+            oReply.ErrorContext = res.ErrorContext
+            Return oReply
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=3 where TableName = '" & sTableName & "'")
+          res = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=3 where TableName = '" & sTableName & "'")
+          If res.Success = False Then
+            oReply.Success = False
+            oReply.ErrorContext = res.ErrorContext
+            Return oReply
+          End If
         End If
         oReply.ReplyObject = False
       End If
@@ -192,7 +212,7 @@ Public Class CampaignStageProxy
               UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
             Else
               UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-              UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+              UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
             End If
             Try
               Await UpdateCommand.ExecuteNonQueryAsync()
@@ -213,7 +233,7 @@ Public Class CampaignStageProxy
               InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
               InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
             Else
-              InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", System.DateTime.Now)
+              InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
               InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
             End If
             Try
