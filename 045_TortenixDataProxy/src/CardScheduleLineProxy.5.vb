@@ -124,7 +124,7 @@ Partial Public Class CardScheduleLineProxy
                             ' Marks the row as changed locally and keeps LastSyncDateTime from the
                             ' line, so the last sync time is not moved forward.
                             UpdateSQLCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
-                            UpdateSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", line.LastSyncDateTime)
+                            UpdateSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{line.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
 
                         ' If the key was removed after the existence check, this affects zero rows
@@ -164,7 +164,7 @@ Partial Public Class CardScheduleLineProxy
                             InsertSQLCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                         Else
-                            InsertSQLCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            InsertSQLCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                             InsertSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{line.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
 
