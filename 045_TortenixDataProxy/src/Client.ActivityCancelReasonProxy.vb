@@ -41,7 +41,7 @@ Public Class ActivityCancelReasonProxy
                     If Not slRes.Success Then
                         src.Success = False
                         src.ErrorContext = slRes.ErrorContext
-                        Return slRes
+                        Return src
                     End If
                 End If
 
@@ -55,11 +55,26 @@ Public Class ActivityCancelReasonProxy
                 sbSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sbSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                Dim slCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not slCreate.Success Then
+                    src.Success = False
+                    src.ErrorContext = slCreate.ErrorContext
+                    Return src
+                End If
                 If tblVer.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{TableName}',{ServerTableVersionNo})")
+                    slCreate = LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{TableName}',{ServerTableVersionNo})")
+                    If Not slCreate.Success Then
+                        src.Success = False
+                        src.ErrorContext = slCreate.ErrorContext
+                        Return src
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={ServerTableVersionNo} where TableName = '{TableName}'")
+                    slCreate = LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={ServerTableVersionNo} where TableName = '{TableName}'")
+                    If Not slCreate.Success Then
+                        src.Success = False
+                        src.ErrorContext = slCreate.ErrorContext
+                        Return src
+                    End If
                 End If
 
                 src.ReplyObject = False
@@ -175,7 +190,7 @@ Public Class ActivityCancelReasonProxy
                                 syncUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             Else
                                 syncUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                                syncUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncActivityCancelReasonModel.LastSyncDateTime)
+                                syncUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncActivityCancelReasonModel.LastSyncDateTime))
                             End If
                             Await syncUpdate.ExecuteNonQueryAsync()
                         Catch ex As Exception
@@ -194,7 +209,7 @@ Public Class ActivityCancelReasonProxy
                                 syncInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 syncInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             Else
-                                syncInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                syncInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                                 syncInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncActivityCancelReasonModel.LastSyncDateTime))
                             End If
                             Await syncInsert.ExecuteNonQueryAsync()
