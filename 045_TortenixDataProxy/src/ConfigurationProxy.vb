@@ -62,7 +62,7 @@ Public Class ConfigurationProxy
 					If ReplyContext2.Success = False Then
 						ReplyContext.Success = False
 						ReplyContext.ErrorContext = ReplyContext2.ErrorContext
-						Return ReplyContext2
+						Return ReplyContext
 					End If
 				End If
 
@@ -143,22 +143,42 @@ Public Class ConfigurationProxy
 				sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
 				sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-				LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				ReplyContext2 = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				If ReplyContext2.Success = False Then
+					ReplyContext.Success = False
+					ReplyContext.ErrorContext = ReplyContext2.ErrorContext
+					Return ReplyContext
+				End If
 
 				'Create Index
 				sql = New System.Text.StringBuilder
 				' This index serves the Language filter in ConfigurationLookupByLanguageAsync.
 				sql.AppendLine("CREATE INDEX " & Tablename & "_Language On " & Tablename & " (Language)")
-				LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				ReplyContext2 = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				If ReplyContext2.Success = False Then
+					ReplyContext.Success = False
+					ReplyContext.ErrorContext = ReplyContext2.ErrorContext
+					Return ReplyContext
+				End If
 
 				' A version of -1 gets a new tblSyncTables row. Any other version updates the
 				' existing row, so tblSyncTables holds at most one row per table name from
 				' this code.
 				If LocalObjectVersionContext.ReplyObject = -1 Then
 					'Add to SyncTable
-					LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & Tablename & "'," & CorrectVersionNo & ")")
+					ReplyContext2 = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & Tablename & "'," & CorrectVersionNo & ")")
+					If ReplyContext2.Success = False Then
+						ReplyContext.Success = False
+						ReplyContext.ErrorContext = ReplyContext2.ErrorContext
+						Return ReplyContext
+					End If
 				Else
-					LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CorrectVersionNo & " where TableName = '" & Tablename & "'")
+					ReplyContext2 = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CorrectVersionNo & " where TableName = '" & Tablename & "'")
+					If ReplyContext2.Success = False Then
+						ReplyContext.Success = False
+						ReplyContext.ErrorContext = ReplyContext2.ErrorContext
+						Return ReplyContext
+					End If
 				End If
 
 				' False tells callers the table was just created empty.
@@ -581,7 +601,7 @@ Public Class ConfigurationProxy
 								CommandInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 								CommandInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
 							Else
-								CommandInsert.Parameters.AddWithValue("@ModifiedDateTime", System.DateTime.Now)
+								CommandInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
 								CommandInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", .LastSyncDateTime))
 							End If
 
