@@ -46,7 +46,7 @@ Public Class ConsentQuestionProxy
                     If rReply.Success = False Then
                         oReply.Success = False
                         oReply.ErrorContext = rReply.ErrorContext
-                        Return rReply
+                        Return oReply
                     End If
                 End If
 
@@ -65,11 +65,26 @@ Public Class ConsentQuestionProxy
                 sql.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                Dim cReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If cReply.Success = False Then
+                    oReply.Success = False
+                    oReply.ErrorContext = cReply.ErrorContext
+                    Return oReply
+                End If
                 If LocalVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & TableVersionNo & ")")
+                    cReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & TableVersionNo & ")")
+                    If cReply.Success = False Then
+                        oReply.Success = False
+                        oReply.ErrorContext = cReply.ErrorContext
+                        Return oReply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVersionNo & " where TableName = '" & TableName & "'")
+                    cReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVersionNo & " where TableName = '" & TableName & "'")
+                    If cReply.Success = False Then
+                        oReply.Success = False
+                        oReply.ErrorContext = cReply.ErrorContext
+                        Return oReply
+                    End If
                 End If
 
                 oReply.ReplyObject = False
@@ -208,7 +223,7 @@ Public Class ConsentQuestionProxy
                             UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", syncConsentQuestionModel.LastSyncDateTime)
+                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncConsentQuestionModel.LastSyncDateTime))
                         End If
                         Await UpdateCommand.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -234,7 +249,7 @@ Public Class ConsentQuestionProxy
                             InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncConsentQuestionModel.LastSyncDateTime))
                         End If
                         Await InsertCommand.ExecuteNonQueryAsync
