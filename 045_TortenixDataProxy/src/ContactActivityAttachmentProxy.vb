@@ -39,7 +39,7 @@ Public Class ContactActivityAttachmentProxy
                     If Not DropReply.Success Then
                         Out.Success = False
                         Out.ErrorContext = DropReply.ErrorContext
-                        Return DropReply
+                        Return Out
                     End If
                 End If
                 Dim CreateTableSQL As New StringBuilder()
@@ -53,15 +53,35 @@ Public Class ContactActivityAttachmentProxy
                 CreateTableSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 CreateTableSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 CreateTableSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString())
+                Dim CreateReply = LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString())
+                If Not CreateReply.Success Then
+                    Out.Success = False
+                    Out.ErrorContext = CreateReply.ErrorContext
+                    Return Out
+                End If
                 CreateTableSQL = New StringBuilder()
                 CreateTableSQL.AppendLine("CREATE INDEX " & TableName & "_ContactActivity On " & TableName & " (ContactActivity)")
-                LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString())
+                CreateReply = LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString())
+                If Not CreateReply.Success Then
+                    Out.Success = False
+                    Out.ErrorContext = CreateReply.ErrorContext
+                    Return Out
+                End If
 
                 If VersionReply.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',3)")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',3)")
+                    If Not CreateReply.Success Then
+                        Out.Success = False
+                        Out.ErrorContext = CreateReply.ErrorContext
+                        Return Out
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=3 where TableName = '" & TableName & "'")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=3 where TableName = '" & TableName & "'")
+                    If Not CreateReply.Success Then
+                        Out.Success = False
+                        Out.ErrorContext = CreateReply.ErrorContext
+                        Return Out
+                    End If
                 End If
                 Out.ReplyObject = False
             End If
@@ -206,7 +226,7 @@ Public Class ContactActivityAttachmentProxy
                             updateSql.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                         Else
                             updateSql.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
-                            updateSql.Parameters.AddWithValue("@LastSyncDateTime", syncContactActivityAttachment.LastSyncDateTime)
+                            updateSql.Parameters.AddWithValue("@LastSyncDateTime", $"{syncContactActivityAttachment.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
 
                         Await updateSql.ExecuteNonQueryAsync()
@@ -234,7 +254,7 @@ Public Class ContactActivityAttachmentProxy
                             insertsql.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             insertsql.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                         Else
-                            insertsql.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            insertsql.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                             insertsql.Parameters.AddWithValue("@LastSyncDateTime", $"{syncContactActivityAttachment.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
 
