@@ -61,7 +61,7 @@ Public Class ContactActivityEventProxy
                     If rs.Success = False Then
                         sr.Success = False
                         sr.ErrorContext = rs.ErrorContext
-                        Return rs
+                        Return sr
                     End If
 
                 End If
@@ -84,21 +84,41 @@ Public Class ContactActivityEventProxy
                 SQLString.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 SQLString.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 SQLString.AppendLine("  [LastSyncDateTime] [datetime] NULL" & ")")
-                LocalDatabase.ExecuteLocalSQL(SQLString.ToString)
+                Dim rsCreate = LocalDatabase.ExecuteLocalSQL(SQLString.ToString)
+                If rsCreate.Success = False Then
+                    sr.Success = False
+                    sr.ErrorContext = rsCreate.ErrorContext
+                    Return sr
+                End If
 
                 SQLString = New Text.StringBuilder
                 ' Index for ContactActivityEventLookupByContactActivityItemAsync, which
                 ' filters on this column.
                 SQLString.AppendLine("CREATE INDEX " & TableName & "_ContactActivityItem On " & TableName & " (ContactActivityItem)")
-                LocalDatabase.ExecuteLocalSQL(SQLString.ToString)
+                rsCreate = LocalDatabase.ExecuteLocalSQL(SQLString.ToString)
+                If rsCreate.Success = False Then
+                    sr.Success = False
+                    sr.ErrorContext = rsCreate.ErrorContext
+                    Return sr
+                End If
 
                 ' A version of -1 is treated as having no tblSyncTables row yet, so one is
                 ' inserted. Any other value updates the existing row.
                 If rslt.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentVersionNo & ")")
+                    rsCreate = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentVersionNo & ")")
+                    If rsCreate.Success = False Then
+                        sr.Success = False
+                        sr.ErrorContext = rsCreate.ErrorContext
+                        Return sr
+                    End If
                 Else
                     'update versionNo
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersionNo & " where TableName = '" & TableName & "'")
+                    rsCreate = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersionNo & " where TableName = '" & TableName & "'")
+                    If rsCreate.Success = False Then
+                        sr.Success = False
+                        sr.ErrorContext = rsCreate.ErrorContext
+                        Return sr
+                    End If
                 End If
 
                 sr.ReplyObject = False
@@ -360,7 +380,7 @@ DoNewRecord:
                         newSQLCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         newSQLCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                     Else
-                        newSQLCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                        newSQLCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                         newSQLCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{syncContactActivityEventModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                     End If
 
