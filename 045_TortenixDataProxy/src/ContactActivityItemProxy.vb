@@ -67,7 +67,7 @@ Public Class ContactActivityItemProxy
                     If drc.Success = False Then
                         sRC.Success = False
                         sRC.ErrorContext = drc.ErrorContext
-                        Return drc
+                        Return sRC
                     End If
                 End If
 
@@ -98,33 +98,68 @@ Public Class ContactActivityItemProxy
                 _SQLString.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 _SQLString.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(_SQLString.ToString)
+                Dim crc As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(_SQLString.ToString)
+                If crc.Success = False Then
+                    sRC.Success = False
+                    sRC.ErrorContext = crc.ErrorContext
+                    Return sRC
+                End If
 
                 _SQLString = New System.Text.StringBuilder
                 ' One index per local lookup: ContactID, ContactActivity, Recipient, and
                 ' LinkType with LinkID together.
                 _SQLString.AppendLine("CREATE INDEX " & _tableName & "_ContactID On " & _tableName & " (ContactID)")
-                LocalDatabase.ExecuteLocalSQL(_SQLString.ToString)
+                crc = LocalDatabase.ExecuteLocalSQL(_SQLString.ToString)
+                If crc.Success = False Then
+                    sRC.Success = False
+                    sRC.ErrorContext = crc.ErrorContext
+                    Return sRC
+                End If
 
                 _SQLString = New System.Text.StringBuilder
                 _SQLString.AppendLine("CREATE INDEX " & _tableName & "_ContactActivity On " & _tableName & " (ContactActivity)")
-                LocalDatabase.ExecuteLocalSQL(_SQLString.ToString)
+                crc = LocalDatabase.ExecuteLocalSQL(_SQLString.ToString)
+                If crc.Success = False Then
+                    sRC.Success = False
+                    sRC.ErrorContext = crc.ErrorContext
+                    Return sRC
+                End If
 
                 _SQLString = New System.Text.StringBuilder
                 _SQLString.AppendLine("CREATE INDEX " & _tableName & "_Recipient On " & _tableName & " (Recipient)")
-                LocalDatabase.ExecuteLocalSQL(_SQLString.ToString)
+                crc = LocalDatabase.ExecuteLocalSQL(_SQLString.ToString)
+                If crc.Success = False Then
+                    sRC.Success = False
+                    sRC.ErrorContext = crc.ErrorContext
+                    Return sRC
+                End If
 
                 _SQLString = New System.Text.StringBuilder
                 _SQLString.AppendLine("CREATE INDEX " & _tableName & "_LinkTypeLinkID On " & _tableName & " (LinkType,LinkID)")
-                LocalDatabase.ExecuteLocalSQL(_SQLString.ToString)
+                crc = LocalDatabase.ExecuteLocalSQL(_SQLString.ToString)
+                If crc.Success = False Then
+                    sRC.Success = False
+                    sRC.ErrorContext = crc.ErrorContext
+                    Return sRC
+                End If
 
                 ' A version of -1 is taken to mean tblSyncTables has no row for this table
                 ' yet, so one is inserted. Any other value means a row exists, and only its
                 ' VersionNo changes.
                 If _objectVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & _tableName & "'," & _compareVersionNo & ")")
+                    crc = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & _tableName & "'," & _compareVersionNo & ")")
+                    If crc.Success = False Then
+                        sRC.Success = False
+                        sRC.ErrorContext = crc.ErrorContext
+                        Return sRC
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & _compareVersionNo & " where TableName = '" & _tableName & "'")
+                    crc = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & _compareVersionNo & " where TableName = '" & _tableName & "'")
+                    If crc.Success = False Then
+                        sRC.Success = False
+                        sRC.ErrorContext = crc.ErrorContext
+                        Return sRC
+                    End If
                 End If
 
                 ' False tells the caller the table was created from scratch on this call.
@@ -370,7 +405,7 @@ left join tblContact RecipientContact on RecipientContact.ContactID=tblContactAc
                             _updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             _updateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            _updateCommand.Parameters.AddWithValue("@LastSyncDateTime", _model.LastSyncDateTime)
+                            _updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", _model.LastSyncDateTime))
                         End If
                         Await _updateCommand.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -399,7 +434,7 @@ left join tblContact RecipientContact on RecipientContact.ContactID=tblContactAc
                             _insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             _insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            _insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            _insertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             _insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", _model.LastSyncDateTime))
                         End If
                         Await _insertCommand.ExecuteNonQueryAsync
