@@ -48,7 +48,7 @@ Public Class ContactAssociationProxy
                     If rDrop.Success = False Then
                         m.Success = False
                         m.ErrorContext = rDrop.ErrorContext
-                        Return rDrop
+                        Return m
                     End If
                 End If
 
@@ -72,32 +72,67 @@ Public Class ContactAssociationProxy
                 sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim rCreate = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If rCreate.Success = False Then
+                    m.Success = False
+                    m.ErrorContext = rCreate.ErrorContext
+                    Return m
+                End If
 
                 sb = New System.Text.StringBuilder
                 ' Index names include the table name because SQLite index names are shared across
                 ' the whole database. Without it, the plain and Master tables would clash.
                 sb.AppendLine("CREATE INDEX " & sLocalTableName & "_JobRole On " & sLocalTableName & " (JobRole)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                rCreate = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If rCreate.Success = False Then
+                    m.Success = False
+                    m.ErrorContext = rCreate.ErrorContext
+                    Return m
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & sLocalTableName & "_ChildContactID On " & sLocalTableName & " (ChildContactID)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                rCreate = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If rCreate.Success = False Then
+                    m.Success = False
+                    m.ErrorContext = rCreate.ErrorContext
+                    Return m
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & sLocalTableName & "_ContactID On " & sLocalTableName & " (ContactID)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                rCreate = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If rCreate.Success = False Then
+                    m.Success = False
+                    m.ErrorContext = rCreate.ErrorContext
+                    Return m
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & sLocalTableName & "_Persona On " & sLocalTableName & " (Persona)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                rCreate = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If rCreate.Success = False Then
+                    m.Success = False
+                    m.ErrorContext = rCreate.ErrorContext
+                    Return m
+                End If
 
                 ' A version of -1 is taken to mean tblSyncTables has no row for this table, so one
                 ' is inserted. Any other value updates the existing row.
                 If rVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sLocalTableName & "'," & CurrentVersion & ")")
+                    rCreate = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sLocalTableName & "'," & CurrentVersion & ")")
+                    If rCreate.Success = False Then
+                        m.Success = False
+                        m.ErrorContext = rCreate.ErrorContext
+                        Return m
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersion & " where TableName = '" & sLocalTableName & "'")
+                    rCreate = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersion & " where TableName = '" & sLocalTableName & "'")
+                    If rCreate.Success = False Then
+                        m.Success = False
+                        m.ErrorContext = rCreate.ErrorContext
+                        Return m
+                    End If
                 End If
                 ' False tells callers that this call created the table, so it is empty.
                 m.ReplyObject = False
@@ -633,7 +668,7 @@ left join tblPersona on tblPersona.Persona=tblContactAssociation.Persona", UseMa
                             cmdUpsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             cmdUpsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            cmdUpsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            cmdUpsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             cmdUpsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncContactAssociationModel.LastSyncDateTime))
                         End If
                         Try
