@@ -46,7 +46,7 @@ Public Class ContactConsentProxy
           Dim drop = LocalDatabase.ExecuteLocalSQL("Drop table " & TableName & "")
           If Not drop.Success Then
             response.Success = False : response.ErrorContext = drop.ErrorContext
-            Return DirectCast(CObj(drop), ServerObjectReplyContext(Of Boolean))
+            Return response
           End If
         End If
         Dim sbSQL = New System.Text.StringBuilder
@@ -61,19 +61,39 @@ Public Class ContactConsentProxy
         sbSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         sbSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         sbSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+        Dim create = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+        If Not create.Success Then
+          response.Success = False : response.ErrorContext = create.ErrorContext
+          Return response
+        End If
         sbSQL = New System.Text.StringBuilder
         sbSQL.AppendLine("CREATE INDEX " & TableName & "_ConsentQuestion On " & TableName & " (ConsentQuestion)")
-        LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+        create = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+        If Not create.Success Then
+          response.Success = False : response.ErrorContext = create.ErrorContext
+          Return response
+        End If
         sbSQL = New System.Text.StringBuilder
         sbSQL.AppendLine("CREATE INDEX " & TableName & "_ContactID On " & TableName & " (ContactID)")
-        LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+        create = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+        If Not create.Success Then
+          response.Success = False : response.ErrorContext = create.ErrorContext
+          Return response
+        End If
         ' A version of -1 means tblSyncTables has no row for this table yet, so one is inserted;
         ' otherwise the existing row is moved to version 1.
         If TableVersionNumber.ReplyObject = -1 Then
           Dim Updatesync = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+          If Not Updatesync.Success Then
+            response.Success = False : response.ErrorContext = Updatesync.ErrorContext
+            Return response
+          End If
         Else
           Dim Updatesync = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+          If Not Updatesync.Success Then
+            response.Success = False : response.ErrorContext = Updatesync.ErrorContext
+            Return response
+          End If
         End If
         ' Tells callers the table is new or empty. GetContactConsentToSyncAsync passes this flag
         ' on to GetToSyncAsync.
@@ -284,7 +304,7 @@ Public Class ContactConsentProxy
               UpdateSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
             Else
               UpdateSQLCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-              UpdateSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", syncm.LastSyncDateTime)
+              UpdateSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncm.LastSyncDateTime))
             End If
             Await UpdateSQLCommand.ExecuteNonQueryAsync
           Catch ex As Exception
@@ -305,7 +325,7 @@ Public Class ContactConsentProxy
               InsertSQLCommand.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
               InsertSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
             Else
-              InsertSQLCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+              InsertSQLCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
               InsertSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncm.LastSyncDateTime))
             End If
             Await InsertSQLCommand.ExecuteNonQueryAsync
