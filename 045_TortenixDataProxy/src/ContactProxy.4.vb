@@ -127,7 +127,7 @@ Partial Public Class ContactProxy
                             SqliteCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             SqliteCommandUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            SqliteCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", ContactToUpdate.LastSyncDateTime)
+                            SqliteCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", ContactToUpdate.LastSyncDateTime))
                         End If
                         Await SqliteCommandUpdate.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -177,7 +177,7 @@ Partial Public Class ContactProxy
                             SqliteCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             SqliteCommandInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            SqliteCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            SqliteCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             SqliteCommandInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", ContactToUpdate.LastSyncDateTime))
                         End If
                         Await SqliteCommandInsert.ExecuteNonQueryAsync()
