@@ -51,7 +51,7 @@ Public Class ContactTagProxy
                     If Not vDropReply.Success Then
                         vReply.Success = False
                         vReply.ErrorContext = vDropReply.ErrorContext
-                        Return vDropReply
+                        Return vReply
                     End If
                 End If
                 'Create the table
@@ -68,15 +68,30 @@ Public Class ContactTagProxy
                 vSB.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 vSB.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 vSB.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(vSB.ToString)
+                Dim vCreateReply = LocalDatabase.ExecuteLocalSQL(vSB.ToString)
+                If Not vCreateReply.Success Then
+                    vReply.Success = False
+                    vReply.ErrorContext = vCreateReply.ErrorContext
+                    Return vReply
+                End If
 
                 'Record the table version
                 If vResult.ReplyObject = -1 Then 'if it is a new table add tableName to tblSyncTables
                     ' A -1 version means tblSyncTables has no row for this name, so an UPDATE
                     ' would match nothing and the version would never be recorded.
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & vTableName & "'," & vTargetVersion & ")")
+                    vCreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & vTableName & "'," & vTargetVersion & ")")
+                    If Not vCreateReply.Success Then
+                        vReply.Success = False
+                        vReply.ErrorContext = vCreateReply.ErrorContext
+                        Return vReply
+                    End If
                 Else 'Update the version No
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & vTargetVersion & " where TableName = '" & vTableName & "'")
+                    vCreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & vTargetVersion & " where TableName = '" & vTableName & "'")
+                    If Not vCreateReply.Success Then
+                        vReply.Success = False
+                        vReply.ErrorContext = vCreateReply.ErrorContext
+                        Return vReply
+                    End If
                 End If
                 ' Tells callers the table is new and empty. GetContactTagToSyncAsync passes
                 ' this flag on to the sync fetch.
@@ -216,7 +231,7 @@ Public Class ContactTagProxy
                             vSQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             vSQLUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            vSQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", vModel.LastSyncDateTime)
+                            vSQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", vModel.LastSyncDateTime))
                         End If
 
                         Await vSQLUpdate.ExecuteNonQueryAsync()
@@ -239,7 +254,7 @@ Public Class ContactTagProxy
                             vSQLInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             vSQLInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            vSQLInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            vSQLInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             vSQLInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", vModel.LastSyncDateTime))
                         End If
                         Await vSQLInsert.ExecuteNonQueryAsync()
