@@ -123,7 +123,7 @@ Partial Public Class DLInvoiceLineProxy
                             UpdateStatement.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         Else
                             UpdateStatement.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-                            UpdateStatement.Parameters.AddWithValue("@LastSyncDateTime", syncDLInvoiceLineModel.LastSyncDateTime)
+                            UpdateStatement.Parameters.AddWithValue("@LastSyncDateTime", $"{syncDLInvoiceLineModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         Await UpdateStatement.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -170,7 +170,7 @@ Partial Public Class DLInvoiceLineProxy
                             InsertStatement.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertStatement.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         Else
-                            InsertStatement.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            InsertStatement.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                             InsertStatement.Parameters.AddWithValue("@LastSyncDateTime", $"{syncDLInvoiceLineModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         Await InsertStatement.ExecuteNonQueryAsync()
