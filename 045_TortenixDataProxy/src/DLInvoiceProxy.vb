@@ -71,7 +71,7 @@ Public Class DLInvoiceProxy
                     If Reply.Success = False Then
                         serverReply.Success = Reply.Success
                         serverReply.ErrorContext = Reply.ErrorContext
-                        Return Reply
+                        Return serverReply
                     End If
                 End If
                 CMD = New Text.StringBuilder
@@ -96,23 +96,48 @@ Public Class DLInvoiceProxy
                 CMD.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 CMD.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 CMD.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(CMD.ToString)
+                Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(CMD.ToString)
+                If CreateReply.Success = False Then
+                    serverReply.Success = CreateReply.Success
+                    serverReply.ErrorContext = CreateReply.ErrorContext
+                    Return serverReply
+                End If
                 CMD = New Text.StringBuilder
                 ' These two indexes back the where clauses of DLInvoiceLookupByAcademicYearAsync
                 ' and DLInvoiceLookupByDebtorAsync.
                 CMD.AppendLine("CREATE INDEX " & ObjectName & "_AcademicYear On " & ObjectName & " (AcademicYear)")
-                LocalDatabase.ExecuteLocalSQL(CMD.ToString)
+                CreateReply = LocalDatabase.ExecuteLocalSQL(CMD.ToString)
+                If CreateReply.Success = False Then
+                    serverReply.Success = CreateReply.Success
+                    serverReply.ErrorContext = CreateReply.ErrorContext
+                    Return serverReply
+                End If
                 CMD = New Text.StringBuilder
                 CMD.AppendLine("CREATE INDEX " & ObjectName & "_Debtor On " & ObjectName & " (Debtor)")
-                LocalDatabase.ExecuteLocalSQL(CMD.ToString)
+                CreateReply = LocalDatabase.ExecuteLocalSQL(CMD.ToString)
+                If CreateReply.Success = False Then
+                    serverReply.Success = CreateReply.Success
+                    serverReply.ErrorContext = CreateReply.ErrorContext
+                    Return serverReply
+                End If
                 ' A version of -1 is treated as having no row for this table in tblSyncTables, so
                 ' one is inserted. Any other value updates the existing row to 7.
                 If VerReply.ReplyObject = -1 Then
                     ' The table name is built into the SQL text here. It only ever comes from the
                     ' fixed names above.
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ObjectName & "',7)")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ObjectName & "',7)")
+                    If CreateReply.Success = False Then
+                        serverReply.Success = CreateReply.Success
+                        serverReply.ErrorContext = CreateReply.ErrorContext
+                        Return serverReply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=7 where TableName = '" & ObjectName & "'")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=7 where TableName = '" & ObjectName & "'")
+                    If CreateReply.Success = False Then
+                        serverReply.Success = CreateReply.Success
+                        serverReply.ErrorContext = CreateReply.ErrorContext
+                        Return serverReply
+                    End If
                 End If
                 ' The reply ends False only when the table has just been dropped and recreated. It
                 ' stays True when the table was already at version 7, or when this name had
@@ -435,7 +460,7 @@ Public Class DLInvoiceProxy
                             updateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             updateCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            updateCMD.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                            updateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await updateCMD.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -462,7 +487,7 @@ Public Class DLInvoiceProxy
                             insCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             insCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            insCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            insCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             insCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await insCmd.ExecuteNonQueryAsync
