@@ -33,7 +33,7 @@ Public Class DLReceiptProxy
                     If Not SQLIteResult.Success Then
                         ret.Success = False
                         ret.ErrorContext = SQLIteResult.ErrorContext
-                        Return SQLIteResult
+                        Return ret
                     End If
                 End If
                 Dim mySQLBuilder As New Text.StringBuilder
@@ -54,31 +54,66 @@ Public Class DLReceiptProxy
                 mySQLBuilder.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 mySQLBuilder.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(mySQLBuilder.ToString)
+                Dim SQLIteCreateResult = LocalDatabase.ExecuteLocalSQL(mySQLBuilder.ToString)
+                If Not SQLIteCreateResult.Success Then
+                    ret.Success = False
+                    ret.ErrorContext = SQLIteCreateResult.ErrorContext
+                    Return ret
+                End If
 
                 mySQLBuilder = New Text.StringBuilder
                 mySQLBuilder.AppendLine("CREATE INDEX " & myTable & "_CardTransaction" & " On " & myTable & " (CardTransaction)")
-                LocalDatabase.ExecuteLocalSQL(mySQLBuilder.ToString)
+                SQLIteCreateResult = LocalDatabase.ExecuteLocalSQL(mySQLBuilder.ToString)
+                If Not SQLIteCreateResult.Success Then
+                    ret.Success = False
+                    ret.ErrorContext = SQLIteCreateResult.ErrorContext
+                    Return ret
+                End If
 
 
                 mySQLBuilder = New Text.StringBuilder
                 mySQLBuilder.AppendLine("CREATE INDEX " & myTable & "_Debtor" & " On " & myTable & " (Debtor)")
-                LocalDatabase.ExecuteLocalSQL(mySQLBuilder.ToString)
+                SQLIteCreateResult = LocalDatabase.ExecuteLocalSQL(mySQLBuilder.ToString)
+                If Not SQLIteCreateResult.Success Then
+                    ret.Success = False
+                    ret.ErrorContext = SQLIteCreateResult.ErrorContext
+                    Return ret
+                End If
 
 
                 mySQLBuilder = New Text.StringBuilder
                 mySQLBuilder.AppendLine("CREATE INDEX " & myTable & "_InvoiceTransID" & " On " & myTable & " (InvoiceTransID)")
-                LocalDatabase.ExecuteLocalSQL(mySQLBuilder.ToString)
+                SQLIteCreateResult = LocalDatabase.ExecuteLocalSQL(mySQLBuilder.ToString)
+                If Not SQLIteCreateResult.Success Then
+                    ret.Success = False
+                    ret.ErrorContext = SQLIteCreateResult.ErrorContext
+                    Return ret
+                End If
 
 
                 mySQLBuilder = New Text.StringBuilder
                 mySQLBuilder.AppendLine("CREATE INDEX " & myTable & "_TransNo" & " On " & myTable & " (TransNo)")
-                LocalDatabase.ExecuteLocalSQL(mySQLBuilder.ToString)
+                SQLIteCreateResult = LocalDatabase.ExecuteLocalSQL(mySQLBuilder.ToString)
+                If Not SQLIteCreateResult.Success Then
+                    ret.Success = False
+                    ret.ErrorContext = SQLIteCreateResult.ErrorContext
+                    Return ret
+                End If
 
                 If OldVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & myTable & "',6)")
+                    SQLIteCreateResult = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & myTable & "',6)")
+                    If Not SQLIteCreateResult.Success Then
+                        ret.Success = False
+                        ret.ErrorContext = SQLIteCreateResult.ErrorContext
+                        Return ret
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=6 where TableName = '" & myTable & "'")
+                    SQLIteCreateResult = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=6 where TableName = '" & myTable & "'")
+                    If Not SQLIteCreateResult.Success Then
+                        ret.Success = False
+                        ret.ErrorContext = SQLIteCreateResult.ErrorContext
+                        Return ret
+                    End If
                 End If
                 ret.ReplyObject = False
             End If
@@ -233,7 +268,7 @@ Public Class DLReceiptProxy
                             mySQLi_Update.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             mySQLi_Update.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            mySQLi_Update.Parameters.AddWithValue("@LastSyncDateTime", syncDLReceiptModel.LastSyncDateTime)
+                            mySQLi_Update.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncDLReceiptModel.LastSyncDateTime))
                         End If
 
                         Await mySQLi_Update.ExecuteNonQueryAsync()
@@ -264,7 +299,7 @@ Public Class DLReceiptProxy
                             mySQLi_Insert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             mySQLi_Insert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            mySQLi_Insert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            mySQLi_Insert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             mySQLi_Insert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncDLReceiptModel.LastSyncDateTime))
                         End If
 
