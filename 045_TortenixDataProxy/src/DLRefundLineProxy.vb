@@ -60,7 +60,7 @@ Public Class DLRefundLineProxy
                     If Not DropReply.Success Then
                         objReply.Success = False
                         objReply.ErrorContext = DropReply.ErrorContext
-                        Return DropReply
+                        Return objReply
                     End If
                 End If
                 Dim CreateString As New Text.StringBuilder
@@ -74,26 +74,51 @@ Public Class DLRefundLineProxy
                 CreateString.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 CreateString.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 CreateString.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(CreateString.ToString)
+                Dim CreateReply = LocalDatabase.ExecuteLocalSQL(CreateString.ToString)
+                If Not CreateReply.Success Then
+                    objReply.Success = False
+                    objReply.ErrorContext = CreateReply.ErrorContext
+                    Return objReply
+                End If
 
                 'Add an index on the TransID, we'll look this up all the time, and we don't have a foreign key.
                 CreateString = New Text.StringBuilder
                 ' SQLite index names share one namespace across the database. The table name
                 ' is built into each index name to keep the plain and Master indexes apart.
                 CreateString.AppendLine("CREATE INDEX " & TableName & "_TransID On " & TableName & " (TransID)")
-                LocalDatabase.ExecuteLocalSQL(CreateString.ToString)
+                CreateReply = LocalDatabase.ExecuteLocalSQL(CreateString.ToString)
+                If Not CreateReply.Success Then
+                    objReply.Success = False
+                    objReply.ErrorContext = CreateReply.ErrorContext
+                    Return objReply
+                End If
 
                 'Add an index on the CardTransaction so we can easilly update the row.
                 CreateString = New Text.StringBuilder
                 CreateString.AppendLine("CREATE INDEX " & TableName & "_CardTransaction On " & TableName & " (CardTransaction)")
-                LocalDatabase.ExecuteLocalSQL(CreateString.ToString)
+                CreateReply = LocalDatabase.ExecuteLocalSQL(CreateString.ToString)
+                If Not CreateReply.Success Then
+                    objReply.Success = False
+                    objReply.ErrorContext = CreateReply.ErrorContext
+                    Return objReply
+                End If
 
                 ' A stored version of -1 takes the insert path and adds the row for this
                 ' table. Any other value updates the existing row instead.
                 If SVVReply.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',2)")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',2)")
+                    If Not CreateReply.Success Then
+                        objReply.Success = False
+                        objReply.ErrorContext = CreateReply.ErrorContext
+                        Return objReply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & TableName & "'")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & TableName & "'")
+                    If Not CreateReply.Success Then
+                        objReply.Success = False
+                        objReply.ErrorContext = CreateReply.ErrorContext
+                        Return objReply
+                    End If
                 End If
                 ' Reporting False tells callers that the table was created or rebuilt in this
                 ' call, so it holds no local rows. The sync read below passes this flag on to
@@ -282,7 +307,7 @@ Public Class DLRefundLineProxy
                             scmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             scmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            scmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                            scmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await scmdUpdate.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -304,7 +329,7 @@ Public Class DLRefundLineProxy
                             scmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             scmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            scmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            scmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             scmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await scmdInsert.ExecuteNonQueryAsync
