@@ -72,7 +72,7 @@ Public Class DashboardItemProxy
           If Not loResult.Success Then
             FunctionReturn.Success = False
             FunctionReturn.ErrorContext = loResult.ErrorContext
-            Return loResult
+            Return FunctionReturn
           End If
         End If
 
@@ -92,7 +92,12 @@ Public Class DashboardItemProxy
           .AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
         End With
-        LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        Dim loCreateResult As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        If Not loCreateResult.Success Then
+          FunctionReturn.Success = False
+          FunctionReturn.ErrorContext = loCreateResult.ErrorContext
+          Return FunctionReturn
+        End If
 
         'Now Indexes
         sb = New StringBuilder
@@ -100,15 +105,30 @@ Public Class DashboardItemProxy
           .AppendLine($"CREATE INDEX {LocalObjectName}_QueryID On {LocalObjectName} (QueryID)")
 
         End With
-        LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        loCreateResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+        If Not loCreateResult.Success Then
+          FunctionReturn.Success = False
+          FunctionReturn.ErrorContext = loCreateResult.ErrorContext
+          Return FunctionReturn
+        End If
 
 
         ' A version of -1 is taken to mean tblSyncTables has no row for this table yet, so one
         ' is inserted. Any other value updates the existing row.
         If LocalScriptVersionNoResult.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{LocalObjectName}',1)")
+          loCreateResult = LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{LocalObjectName}',1)")
+          If Not loCreateResult.Success Then
+            FunctionReturn.Success = False
+            FunctionReturn.ErrorContext = loCreateResult.ErrorContext
+            Return FunctionReturn
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo=1 where TableName = '{LocalObjectName}'")
+          loCreateResult = LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo=1 where TableName = '{LocalObjectName}'")
+          If Not loCreateResult.Success Then
+            FunctionReturn.Success = False
+            FunctionReturn.ErrorContext = loCreateResult.ErrorContext
+            Return FunctionReturn
+          End If
         End If
 
         FunctionReturn.ReplyObject = False
@@ -299,7 +319,7 @@ Public Class DashboardItemProxy
               LocalUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
             Else
               LocalUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-              LocalUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", UpdDashboardItem.LastSyncDateTime)
+              LocalUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{UpdDashboardItem.LastSyncDateTime:yyyy-MM-dd HH:mm}")
             End If
             Await LocalUpdateCommand.ExecuteNonQueryAsync()
           Catch ex As Exception
@@ -327,7 +347,7 @@ Public Class DashboardItemProxy
               LocalInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
               LocalInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
             Else
-              LocalInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+              LocalInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
               LocalInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{UpdDashboardItem.LastSyncDateTime:yyyy-MM-dd HH:mm}")
             End If
             Await LocalInsertCommand.ExecuteNonQueryAsync()
