@@ -37,7 +37,7 @@ Public Class DataPointProxy : Inherits TortenixBaseProxy
                 'Drop Table and Recreate
                 If TableExistsContext.ReplyObject = True Then
                     Dim ReplyContext1 = LocalDatabase.ExecuteLocalSQL("Drop table " & LocalTableName & "")
-                    If ReplyContext1.Success = False Then ReplyContext.Success = False : ReplyContext.ErrorContext = ReplyContext1.ErrorContext : Return ReplyContext1
+                    If ReplyContext1.Success = False Then ReplyContext.Success = False : ReplyContext.ErrorContext = ReplyContext1.ErrorContext : Return ReplyContext
                 End If
                 Dim sb As New StringBuilder
                 sb.AppendLine("CREATE TABLE " & LocalTableName & "(")
@@ -56,20 +56,24 @@ Public Class DataPointProxy : Inherits TortenixBaseProxy
                 ' was changed locally.
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim ReplyContext2 = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If ReplyContext2.Success = False Then ReplyContext.Success = False : ReplyContext.ErrorContext = ReplyContext2.ErrorContext : Return ReplyContext
 
                 'Add Indexes
                 sb = New StringBuilder
                 ' This index serves the per-campaign lookup.
                 sb.AppendLine("CREATE INDEX " & LocalTableName & "_Campaign On " & LocalTableName & " (Campaign)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                ReplyContext2 = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If ReplyContext2.Success = False Then ReplyContext.Success = False : ReplyContext.ErrorContext = ReplyContext2.ErrorContext : Return ReplyContext
                 ' -1 means tblSyncTables has no row for this table name yet, so one is inserted.
                 ' Otherwise the existing row is set to version 2, so Version and the literal 2 in
                 ' the update must change together.
                 If LocalVersionNoRC.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "'," & Version & ")")
+                    ReplyContext2 = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "'," & Version & ")")
+                    If ReplyContext2.Success = False Then ReplyContext.Success = False : ReplyContext.ErrorContext = ReplyContext2.ErrorContext : Return ReplyContext
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & LocalTableName & "'")
+                    ReplyContext2 = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & LocalTableName & "'")
+                    If ReplyContext2.Success = False Then ReplyContext.Success = False : ReplyContext.ErrorContext = ReplyContext2.ErrorContext : Return ReplyContext
                 End If
                 ' False tells callers the table was just created empty. GetDataPointToSyncAsync
                 ' passes this flag on to GetToSyncAsync.
@@ -266,7 +270,7 @@ Public Class DataPointProxy : Inherits TortenixBaseProxy
                             UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", syncDataPointModel.LastSyncDateTime)
+                            UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncDataPointModel.LastSyncDateTime))
                         End If
                         Await UpdateCmd.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -291,7 +295,7 @@ Public Class DataPointProxy : Inherits TortenixBaseProxy
                             InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncDataPointModel.LastSyncDateTime))
                         End If
                         Await InsertCmd.ExecuteNonQueryAsync()
