@@ -100,7 +100,7 @@ Partial Public Class DebtorProxy
                             sqlStringforupdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             sqlStringforupdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            sqlStringforupdate.Parameters.AddWithValue("@LastSyncDateTime", syncDebtor.LastSyncDateTime)
+                            sqlStringforupdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncDebtor.LastSyncDateTime))
                         End If
                         Await sqlStringforupdate.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -135,7 +135,7 @@ Partial Public Class DebtorProxy
                             sqlStringForInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             sqlStringForInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            sqlStringForInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            sqlStringForInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             sqlStringForInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncDebtor.LastSyncDateTime))
                         End If
                         Await sqlStringForInsert.ExecuteNonQueryAsync()
