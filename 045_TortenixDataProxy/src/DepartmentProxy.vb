@@ -36,7 +36,7 @@ Public Class DepartmentProxy
           If Not SQLReply.Success Then
             R.Success = False
             R.ErrorContext = SQLReply.ErrorContext
-            Return SQLReply
+            Return R
           End If
         End If
         ' Create a new table.
@@ -48,12 +48,27 @@ Public Class DepartmentProxy
         TableSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         TableSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         TableSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        LocalDatabase.ExecuteLocalSQL(TableSQL.ToString)
+        Dim CreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(TableSQL.ToString)
+        If Not CreateReply.Success Then
+          R.Success = False
+          R.ErrorContext = CreateReply.ErrorContext
+          Return R
+        End If
         ' Make sure the the sync table is updated.
         If VersionNo.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & NewDatabaseVersionNo & ")")
+          CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & NewDatabaseVersionNo & ")")
+          If Not CreateReply.Success Then
+            R.Success = False
+            R.ErrorContext = CreateReply.ErrorContext
+            Return R
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & NewDatabaseVersionNo & " where TableName = '" & TableName & "'")
+          CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & NewDatabaseVersionNo & " where TableName = '" & TableName & "'")
+          If Not CreateReply.Success Then
+            R.Success = False
+            R.ErrorContext = CreateReply.ErrorContext
+            Return R
+          End If
         End If
         R.ReplyObject = False
       End If
@@ -183,7 +198,7 @@ Public Class DepartmentProxy
               UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
             Else
               UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-              UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", syncDepartmentModel.LastSyncDateTime)
+              UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncDepartmentModel.LastSyncDateTime))
             End If
             Await UpdateCommand.ExecuteNonQueryAsync
           Catch ex As Exception
@@ -204,7 +219,7 @@ Public Class DepartmentProxy
               InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
               InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
             Else
-              InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+              InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
               InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncDepartmentModel.LastSyncDateTime))
             End If
             Await InsertCommand.ExecuteNonQueryAsync
