@@ -36,7 +36,7 @@ Public Class DiaryProxy
                     If LEX.Success = False Then
                         ReturnObject.Success = False
                         ReturnObject.ErrorContext = LEX.ErrorContext
-                        Return CType(LEX, ServerObjectReplyContext(Of Boolean))
+                        Return ReturnObject
                     End If
                 End If
                 Dim MySQL As New System.Text.StringBuilder
@@ -63,26 +63,66 @@ Public Class DiaryProxy
                 MySQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 MySQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 MySQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(MySQL.ToString)
+                Dim CEX = LocalDatabase.ExecuteLocalSQL(MySQL.ToString)
+                If CEX.Success = False Then
+                    ReturnObject.Success = False
+                    ReturnObject.ErrorContext = CEX.ErrorContext
+                    Return ReturnObject
+                End If
                 MySQL = New System.Text.StringBuilder
                 MySQL.AppendLine("CREATE INDEX " & TableName & "_ActivityPlanYear On " & TableName & " (ActivityPlanYear)")
-                LocalDatabase.ExecuteLocalSQL(MySQL.ToString)
+                CEX = LocalDatabase.ExecuteLocalSQL(MySQL.ToString)
+                If CEX.Success = False Then
+                    ReturnObject.Success = False
+                    ReturnObject.ErrorContext = CEX.ErrorContext
+                    Return ReturnObject
+                End If
                 MySQL = New System.Text.StringBuilder
                 MySQL.AppendLine("CREATE INDEX " & TableName & "_Owner On " & TableName & " (Owner)")
-                LocalDatabase.ExecuteLocalSQL(MySQL.ToString)
+                CEX = LocalDatabase.ExecuteLocalSQL(MySQL.ToString)
+                If CEX.Success = False Then
+                    ReturnObject.Success = False
+                    ReturnObject.ErrorContext = CEX.ErrorContext
+                    Return ReturnObject
+                End If
                 MySQL = New System.Text.StringBuilder
                 MySQL.AppendLine("CREATE INDEX " & TableName & "_RegisterKey On " & TableName & " (RegisterKey)")
-                LocalDatabase.ExecuteLocalSQL(MySQL.ToString)
+                CEX = LocalDatabase.ExecuteLocalSQL(MySQL.ToString)
+                If CEX.Success = False Then
+                    ReturnObject.Success = False
+                    ReturnObject.ErrorContext = CEX.ErrorContext
+                    Return ReturnObject
+                End If
                 MySQL = New System.Text.StringBuilder
                 MySQL.AppendLine("CREATE INDEX " & TableName & "_TaskResult On " & TableName & " (TaskResult)")
-                LocalDatabase.ExecuteLocalSQL(MySQL.ToString)
+                CEX = LocalDatabase.ExecuteLocalSQL(MySQL.ToString)
+                If CEX.Success = False Then
+                    ReturnObject.Success = False
+                    ReturnObject.ErrorContext = CEX.ErrorContext
+                    Return ReturnObject
+                End If
                 MySQL = New System.Text.StringBuilder
                 MySQL.AppendLine("CREATE INDEX " & TableName & "_VenueRoom On " & TableName & " (VenueRoom)")
-                LocalDatabase.ExecuteLocalSQL(MySQL.ToString)
+                CEX = LocalDatabase.ExecuteLocalSQL(MySQL.ToString)
+                If CEX.Success = False Then
+                    ReturnObject.Success = False
+                    ReturnObject.ErrorContext = CEX.ErrorContext
+                    Return ReturnObject
+                End If
                 If LocalVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentVersionNo & ")")
+                    CEX = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentVersionNo & ")")
+                    If CEX.Success = False Then
+                        ReturnObject.Success = False
+                        ReturnObject.ErrorContext = CEX.ErrorContext
+                        Return ReturnObject
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersionNo & " where TableName = '" & TableName & "'")
+                    CEX = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersionNo & " where TableName = '" & TableName & "'")
+                    If CEX.Success = False Then
+                        ReturnObject.Success = False
+                        ReturnObject.ErrorContext = CEX.ErrorContext
+                        Return ReturnObject
+                    End If
                 End If
                 ReturnObject.ReplyObject = False
             End If
@@ -331,7 +371,7 @@ Public Class DiaryProxy
                                 sqlUpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             Else
                                 sqlUpdateCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                                sqlUpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", syncItem.LastSyncDateTime)
+                                sqlUpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncItem.LastSyncDateTime))
                             End If
                             Await sqlUpdateCMD.ExecuteNonQueryAsync()
                         Catch ex As Exception
@@ -366,7 +406,7 @@ Public Class DiaryProxy
                                 sqlInsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 sqlInsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             Else
-                                sqlInsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                sqlInsertCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                                 sqlInsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncItem.LastSyncDateTime))
                             End If
                             Await sqlInsertCMD.ExecuteNonQueryAsync
