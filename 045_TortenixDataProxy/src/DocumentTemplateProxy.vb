@@ -48,7 +48,7 @@ Public Class DocumentTemplateProxy
                     If Not ExecuteLocalSQLResult.Success Then
                         OutputReply.Success = False
                         OutputReply.ErrorContext = ExecuteLocalSQLResult.ErrorContext
-                        Return ExecuteLocalSQLResult
+                        Return OutputReply
                     End If
                 End If
                 'Create the table.
@@ -63,12 +63,27 @@ Public Class DocumentTemplateProxy
                 CreateTableSQLBuilder.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 CreateTableSQLBuilder.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 CreateTableSQLBuilder.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(CreateTableSQLBuilder.ToString)
+                Dim CreateSQLResult = LocalDatabase.ExecuteLocalSQL(CreateTableSQLBuilder.ToString)
+                If Not CreateSQLResult.Success Then
+                    OutputReply.Success = False
+                    OutputReply.ErrorContext = CreateSQLResult.ErrorContext
+                    Return OutputReply
+                End If
                 'Update the database version
                 If LocalDatabaseVersionNo = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalObjectNameText & "',1)")
+                    CreateSQLResult = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalObjectNameText & "',1)")
+                    If Not CreateSQLResult.Success Then
+                        OutputReply.Success = False
+                        OutputReply.ErrorContext = CreateSQLResult.ErrorContext
+                        Return OutputReply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & LocalObjectNameText & "'")
+                    CreateSQLResult = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & LocalObjectNameText & "'")
+                    If Not CreateSQLResult.Success Then
+                        OutputReply.Success = False
+                        OutputReply.ErrorContext = CreateSQLResult.ErrorContext
+                        Return OutputReply
+                    End If
                 End If
                 OutputReply.ReplyObject = False
             End If
@@ -177,7 +192,7 @@ Public Class DocumentTemplateProxy
                         dbUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                     Else
                         dbUpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                        dbUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", syncDocumentTemplateModelItem.LastSyncDateTime)
+                        dbUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncDocumentTemplateModelItem.LastSyncDateTime))
                     End If
                     Try
                         Await dbUpdateCmd.ExecuteNonQueryAsync
@@ -199,7 +214,7 @@ Public Class DocumentTemplateProxy
                         dbInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         dbInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                     Else
-                        dbInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                        dbInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         dbInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncDocumentTemplateModelItem.LastSyncDateTime))
                     End If
                     Try
