@@ -36,7 +36,7 @@ Public Class DocumentTemplateVersionProxy
                     If Not d.Success Then
                         m.Success = False
                         m.ErrorContext = d.ErrorContext
-                        Return d
+                        Return m
                     End If
                 End If
                 Dim sql As New StringBuilder()
@@ -49,15 +49,35 @@ Public Class DocumentTemplateVersionProxy
                 sql.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                Dim c = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not c.Success Then
+                    m.Success = False
+                    m.ErrorContext = c.ErrorContext
+                    Return m
+                End If
                 sql = New StringBuilder()
 
                 sql.AppendLine("CREATE INDEX " & Table & "_DocumentTemplate On " & Table & " (DocumentTemplate)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                c = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not c.Success Then
+                    m.Success = False
+                    m.ErrorContext = c.ErrorContext
+                    Return m
+                End If
                 If Dbv.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & Table & "',2)")
+                    c = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & Table & "',2)")
+                    If Not c.Success Then
+                        m.Success = False
+                        m.ErrorContext = c.ErrorContext
+                        Return m
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & Table & "'")
+                    c = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & Table & "'")
+                    If Not c.Success Then
+                        m.Success = False
+                        m.ErrorContext = c.ErrorContext
+                        Return m
+                    End If
                 End If
                 m.ReplyObject = False
             End If
@@ -190,7 +210,7 @@ Public Class DocumentTemplateVersionProxy
                             UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", d.LastSyncDateTime)
+                            UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", d.LastSyncDateTime))
                         End If
                         Await UpdateCmd.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -214,7 +234,7 @@ Public Class DocumentTemplateVersionProxy
                             InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", d.LastSyncDateTime))
                         End If
                         Await InsertCmd.ExecuteNonQueryAsync
