@@ -43,7 +43,7 @@ Public Class EmailTemplateProxy
                         Else
                             cmd.Success = False
                             cmd.ErrorContext = resLocalAction.ErrorContext
-                            Return resLocalAction
+                            Return cmd
                         End If
                     End If
 
@@ -58,11 +58,29 @@ Public Class EmailTemplateProxy
                     sbsql.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                     sbsql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                     sbsql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                    LocalDatabase.ExecuteLocalSQL(sbsql.ToString)
-                    If resLocalVersionNo.ReplyObject = -1 Then
-                        LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & strLocalTable & "'," & intLocalTableVersionNumber & ")")
+                    Dim resLocalCreate = LocalDatabase.ExecuteLocalSQL(sbsql.ToString)
+                    If resLocalCreate.Success Then
                     Else
-                        LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & intLocalTableVersionNumber & " where TableName = '" & strLocalTable & "'")
+                        cmd.Success = False
+                        cmd.ErrorContext = resLocalCreate.ErrorContext
+                        Return cmd
+                    End If
+                    If resLocalVersionNo.ReplyObject = -1 Then
+                        resLocalCreate = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & strLocalTable & "'," & intLocalTableVersionNumber & ")")
+                        If resLocalCreate.Success Then
+                        Else
+                            cmd.Success = False
+                            cmd.ErrorContext = resLocalCreate.ErrorContext
+                            Return cmd
+                        End If
+                    Else
+                        resLocalCreate = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & intLocalTableVersionNumber & " where TableName = '" & strLocalTable & "'")
+                        If resLocalCreate.Success Then
+                        Else
+                            cmd.Success = False
+                            cmd.ErrorContext = resLocalCreate.ErrorContext
+                            Return cmd
+                        End If
                     End If
                     '*************************************************
                     'indicate that the database version is not current and has been updated
@@ -218,7 +236,7 @@ Public Class EmailTemplateProxy
                         Else
                             sqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
 
-                            sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncEmailTemplateModel.LastSyncDateTime)
+                            sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncEmailTemplateModel.LastSyncDateTime))
                         End If
                         Await sqlUpdate.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -239,7 +257,7 @@ Public Class EmailTemplateProxy
                             sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncEmailTemplateModel.LastSyncDateTime))
                         End If
                         Await sqlInsert.ExecuteNonQueryAsync
