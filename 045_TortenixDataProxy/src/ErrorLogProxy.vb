@@ -16,7 +16,8 @@ Public Class ErrorLogProxy
 
     ''' <summary>
     ''' Makes sure the local error log table, or its Master copy, exists at schema version 4.
-    ''' Success is False only when the version lookup, the existence check or the drop fails.
+    ''' Success is False only when the version lookup, the existence check, the drop or a create
+    ''' statement fails.
     ''' </summary>
     Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As ServerObjectReplyContext(Of Boolean)
         Dim pReply = New ServerObjectReplyContext(Of Boolean) With {
@@ -54,7 +55,7 @@ Public Class ErrorLogProxy
                 If Not pDropTable.Success Then
                     pReply.Success = False
                     pReply.ErrorContext = pDropTable.ErrorContext
-                    Return pDropTable
+                    Return pReply
                 End If
             End If
 
@@ -73,23 +74,48 @@ Public Class ErrorLogProxy
             pCreateTable.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             pCreateTable.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-            LocalDatabase.ExecuteLocalSQL(pCreateTable.ToString)
+            Dim pCreateReply = LocalDatabase.ExecuteLocalSQL(pCreateTable.ToString)
+            If Not pCreateReply.Success Then
+                pReply.Success = False
+                pReply.ErrorContext = pCreateReply.ErrorContext
+                Return pReply
+            End If
 
             pCreateTable = New Text.StringBuilder
             pCreateTable.AppendLine("CREATE INDEX " & TableName & "_UserID On " & TableName & " (UserID)")
-            LocalDatabase.ExecuteLocalSQL(pCreateTable.ToString)
+            pCreateReply = LocalDatabase.ExecuteLocalSQL(pCreateTable.ToString)
+            If Not pCreateReply.Success Then
+                pReply.Success = False
+                pReply.ErrorContext = pCreateReply.ErrorContext
+                Return pReply
+            End If
 
             pCreateTable = New Text.StringBuilder
             pCreateTable.AppendLine("CREATE INDEX " & TableName & "_ErrorLog On " & TableName & " (ErrorLog)")
-            LocalDatabase.ExecuteLocalSQL(pCreateTable.ToString)
+            pCreateReply = LocalDatabase.ExecuteLocalSQL(pCreateTable.ToString)
+            If Not pCreateReply.Success Then
+                pReply.Success = False
+                pReply.ErrorContext = pCreateReply.ErrorContext
+                Return pReply
+            End If
 
             ' A version of -1 gets a new tblSyncTables row; any other value updates the existing
             ' row. The 4 written here must match ExpectedVersionNo, or the table is dropped and
             ' rebuilt on each first validation.
             If LocalTableVersionNo.ReplyObject = -1 Then
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',4)")
+                pCreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',4)")
+                If Not pCreateReply.Success Then
+                    pReply.Success = False
+                    pReply.ErrorContext = pCreateReply.ErrorContext
+                    Return pReply
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=4 where TableName = '" & TableName & "'")
+                pCreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=4 where TableName = '" & TableName & "'")
+                If Not pCreateReply.Success Then
+                    pReply.Success = False
+                    pReply.ErrorContext = pCreateReply.ErrorContext
+                    Return pReply
+                End If
             End If
 
             ' False tells callers the table was just created and is empty; True means it was
@@ -293,7 +319,7 @@ left join tblContact on ContactID=UserID", UseMasterDatabase)
                             cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncErrorLog.LastSyncDateTime)
+                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncErrorLog.LastSyncDateTime))
                         End If
 
 
@@ -327,7 +353,7 @@ left join tblContact on ContactID=UserID", UseMasterDatabase)
                         cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                     Else
-                        cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                        cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncErrorLog.LastSyncDateTime))
                     End If
 
