@@ -52,7 +52,7 @@ Public Class EthnicGroupProxy
                     If dropResponse.Success = False Then
                         ReplyContext.Success = False
                         ReplyContext.ErrorContext = dropResponse.ErrorContext
-                        Return dropResponse
+                        Return ReplyContext
                     End If
 
                 End If
@@ -68,14 +68,29 @@ Public Class EthnicGroupProxy
                 sbCreateTable.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sbCreateTable.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sbCreateTable.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sbCreateTable.ToString)
+                Dim createResponse = LocalDatabase.ExecuteLocalSQL(sbCreateTable.ToString)
+                If createResponse.Success = False Then
+                    ReplyContext.Success = False
+                    ReplyContext.ErrorContext = createResponse.ErrorContext
+                    Return ReplyContext
+                End If
 
                 ' A version of -1 is taken to mean tblSyncTables has no row for this table, so one
                 ' is inserted. Otherwise the existing row is updated.
                 If VersionResponse.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "',1)")
+                    createResponse = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "',1)")
+                    If createResponse.Success = False Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = createResponse.ErrorContext
+                        Return ReplyContext
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & LocalTableName & "'")
+                    createResponse = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & LocalTableName & "'")
+                    If createResponse.Success = False Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = createResponse.ErrorContext
+                        Return ReplyContext
+                    End If
                 End If
                 ' A False ReplyObject tells callers the table was just created, empty, in this
                 ' call. True means the existing table was kept.
@@ -218,7 +233,7 @@ Public Class EthnicGroupProxy
                             updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}",DateTime.Now))
                         Else
                             updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            updateCmd.Parameters.AddWithValue("@LastSyncDateTime", syncEthnicGroupModel.LastSyncDateTime)
+                            updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncEthnicGroupModel.LastSyncDateTime))
                         End If
 
                         Await updateCmd.ExecuteNonQueryAsync
@@ -241,7 +256,7 @@ Public Class EthnicGroupProxy
                             insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             insertCmd.Parameters.AddWithValue("@LastSyncDateTime",String.Format("{0:yyyy-MM-dd HH:mm}",DateTime.Now))
                         Else
-                            insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            insertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}",syncEthnicGroupModel.LastSyncDateTime))
                         End If
 
