@@ -65,7 +65,7 @@ Public Class EventDelegateExtraProxy
                     If e.Success = False Then
                         mReturn.Success = False
                         mReturn.ErrorContext = e.ErrorContext
-                        Return e
+                        Return mReturn
                     End If
                 End If
 
@@ -84,28 +84,58 @@ Public Class EventDelegateExtraProxy
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim c = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If c.Success = False Then
+                    mReturn.Success = False
+                    mReturn.ErrorContext = c.ErrorContext
+                    Return mReturn
+                End If
 
                 sb = New System.Text.StringBuilder
                 ' This index and the two below serve the lookups by delegate, VAT code and event
                 ' extra.
                 sb.AppendLine("CREATE INDEX " & mTableName & "_EventDelegate On " & mTableName & " (EventDelegate)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                c = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If c.Success = False Then
+                    mReturn.Success = False
+                    mReturn.ErrorContext = c.ErrorContext
+                    Return mReturn
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & mTableName & "_VATCode On " & mTableName & " (VATCode)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                c = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If c.Success = False Then
+                    mReturn.Success = False
+                    mReturn.ErrorContext = c.ErrorContext
+                    Return mReturn
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & mTableName & "_EventExtra On " & mTableName & " (EventExtra)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                c = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If c.Success = False Then
+                    mReturn.Success = False
+                    mReturn.ErrorContext = c.ErrorContext
+                    Return mReturn
+                End If
 
                 ' A version of -1 means tblSyncTables has no row for this table yet, so one is
                 ' inserted. Otherwise the existing row is updated to the new version.
                 If mGetVersionNoReply.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & mTableName & "'," & mVersionNo & ")")
+                    c = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & mTableName & "'," & mVersionNo & ")")
+                    If c.Success = False Then
+                        mReturn.Success = False
+                        mReturn.ErrorContext = c.ErrorContext
+                        Return mReturn
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & mVersionNo & " where TableName = '" & mTableName & "'")
+                    c = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & mVersionNo & " where TableName = '" & mTableName & "'")
+                    If c.Success = False Then
+                        mReturn.Success = False
+                        mReturn.ErrorContext = c.ErrorContext
+                        Return mReturn
+                    End If
                 End If
 
                 ' False tells callers the table was just created or rebuilt and is empty.
@@ -312,7 +342,7 @@ Public Class EventDelegateExtraProxy
                         cmUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                     Else
                         cmUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                        cmUpdate.Parameters.AddWithValue("@LastSyncDateTime", mItem.LastSyncDateTime)
+                        cmUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", mItem.LastSyncDateTime))
                     End If
 
                     Try
@@ -338,7 +368,7 @@ Public Class EventDelegateExtraProxy
                         cmInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         cmInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                     Else
-                        cmInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                        cmInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         cmInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", mItem.LastSyncDateTime))
                     End If
 
