@@ -146,7 +146,7 @@ Partial Public Class EventDelegateProxy
                             cmdEventDelegate.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                         Else
                             cmdEventDelegate.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
-                            cmdEventDelegate.Parameters.AddWithValue("@LastSyncDateTime", syncEventDelegateModel.LastSyncDateTime)
+                            cmdEventDelegate.Parameters.AddWithValue("@LastSyncDateTime", $"{syncEventDelegateModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         ' Each update runs on its own. A zero-row update, for example when the row
                         ' vanished after the check, is not reported.
@@ -215,7 +215,7 @@ Partial Public Class EventDelegateProxy
                             cmdNew.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             cmdNew.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                         Else
-                            cmdNew.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            cmdNew.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                             cmdNew.Parameters.AddWithValue("@LastSyncDateTime", $"{syncEventDelegateModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         Await cmdNew.ExecuteNonQueryAsync
