@@ -27,7 +27,7 @@ Public Class EventExtraProxy
     ''' <summary>
     ''' Makes sure the local table exists at version 3. Returns True when it was already there
     ''' at that version and False when it was just created. Success is False when the version
-    ''' lookup, the existence check or the drop fails.
+    ''' lookup, the existence check, the drop or a create statement fails.
     ''' </summary>
     Function ValidateLocalTable(Optional ByVal UseMasterDatabase As Boolean = False) As ServerObjectReplyContext(Of Boolean)
         Dim rv As ServerObjectReplyContext(Of Boolean)
@@ -72,7 +72,7 @@ Public Class EventExtraProxy
                 If SR.Success = False Then
                     rv.Success = False
                     rv.ErrorContext = SR.ErrorContext
-                    Return SR
+                    Return rv
                 End If
             End If
 
@@ -99,25 +99,55 @@ Public Class EventExtraProxy
             sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            Dim CR As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If CR.Success = False Then
+                rv.Success = False
+                rv.ErrorContext = CR.ErrorContext
+                Return rv
+            End If
 
             sb = New StringBuilder()
             sb.AppendLine("CREATE INDEX " & LocalTableName & "_EventID On " & LocalTableName & " (EventID)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            CR = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If CR.Success = False Then
+                rv.Success = False
+                rv.ErrorContext = CR.ErrorContext
+                Return rv
+            End If
 
             sb = New StringBuilder()
             sb.AppendLine("CREATE INDEX " & LocalTableName & "_VATCode On " & LocalTableName & " (VATCode)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            CR = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If CR.Success = False Then
+                rv.Success = False
+                rv.ErrorContext = CR.ErrorContext
+                Return rv
+            End If
 
             sb = New StringBuilder()
             sb.AppendLine("CREATE INDEX " & LocalTableName & "_LedgerCode On " & LocalTableName & " (LedgerCode)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            CR = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If CR.Success = False Then
+                rv.Success = False
+                rv.ErrorContext = CR.ErrorContext
+                Return rv
+            End If
 
             'If we don't have a no local table entry we need to insert it otherwise no need
             If esr.ReplyObject = -1 Then
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "',3)")
+                CR = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "',3)")
+                If CR.Success = False Then
+                    rv.Success = False
+                    rv.ErrorContext = CR.ErrorContext
+                    Return rv
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=3 where TableName = '" & LocalTableName & "'")
+                CR = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=3 where TableName = '" & LocalTableName & "'")
+                If CR.Success = False Then
+                    rv.Success = False
+                    rv.ErrorContext = CR.ErrorContext
+                    Return rv
+                End If
             End If
 
             ' False tells the caller the table was just created empty rather than found
@@ -351,7 +381,7 @@ Public Class EventExtraProxy
                             upd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         Else
                             upd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-                            upd.Parameters.AddWithValue("@LastSyncDateTime", s.LastSyncDateTime)
+                            upd.Parameters.AddWithValue("@LastSyncDateTime", $"{s.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         Await upd.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -380,7 +410,7 @@ Public Class EventExtraProxy
                             ins.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             ins.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         Else
-                            ins.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            ins.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                             ins.Parameters.AddWithValue("@LastSyncDateTime", $"{s.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         Await ins.ExecuteNonQueryAsync
