@@ -42,7 +42,7 @@ Public Class ExamBoardCentreProxy
                     If Not lvDropReply.Success Then
                         lvReply.Success = False
                         lvReply.ErrorContext = lvDropReply.ErrorContext
-                        Return lvDropReply
+                        Return lvReply
                     End If
                 End If
                 Dim lvSB = New Text.StringBuilder
@@ -55,18 +55,38 @@ Public Class ExamBoardCentreProxy
                 lvSB.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 lvSB.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(lvSB.ToString())
+                Dim lvCreateReply = LocalDatabase.ExecuteLocalSQL(lvSB.ToString())
+                If Not lvCreateReply.Success Then
+                    lvReply.Success = False
+                    lvReply.ErrorContext = lvCreateReply.ErrorContext
+                    Return lvReply
+                End If
 
                 lvSB = New Text.StringBuilder
                 lvSB.AppendLine("CREATE INDEX " & lvTableName & "_ExamBoard On " & lvTableName & " (ExamBoard)")
-                LocalDatabase.ExecuteLocalSQL(lvSB.ToString())
+                lvCreateReply = LocalDatabase.ExecuteLocalSQL(lvSB.ToString())
+                If Not lvCreateReply.Success Then
+                    lvReply.Success = False
+                    lvReply.ErrorContext = lvCreateReply.ErrorContext
+                    Return lvReply
+                End If
 
                 ' A stored version of -1 means tblSyncTables has no row for this table yet, so one
                 ' is inserted. Any other value is overwritten in place.
                 If lvVersionReply.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & lvTableName & "'," & lvVersionNo & ")")
+                    lvCreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & lvTableName & "'," & lvVersionNo & ")")
+                    If Not lvCreateReply.Success Then
+                        lvReply.Success = False
+                        lvReply.ErrorContext = lvCreateReply.ErrorContext
+                        Return lvReply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & lvVersionNo & " where TableName = '" & lvTableName & "'")
+                    lvCreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & lvVersionNo & " where TableName = '" & lvTableName & "'")
+                    If Not lvCreateReply.Success Then
+                        lvReply.Success = False
+                        lvReply.ErrorContext = lvCreateReply.ErrorContext
+                        Return lvReply
+                    End If
                 End If
                 ' ReplyObject ends True only when the table was already valid. False tells the
                 ' caller the table has just been created and holds no rows.
@@ -237,7 +257,7 @@ Public Class ExamBoardCentreProxy
                             lvUpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             lvUpdateCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            lvUpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", lvItem.LastSyncDateTime)
+                            lvUpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", lvItem.LastSyncDateTime))
                         End If
                         Dim co = Await lvUpdateCMD.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -257,7 +277,7 @@ Public Class ExamBoardCentreProxy
                             lvInsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             lvInsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            lvInsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            lvInsertCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             lvInsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", lvItem.LastSyncDateTime))
                         End If
                         Dim co = Await lvInsertCMD.ExecuteNonQueryAsync
