@@ -61,7 +61,7 @@ Public Class ExamBoardProxy
 					LocalReply.ErrorContext = DropReply.ErrorContext
 					' The drop error is returned before the table name is cached, so the next
 					' call tries again.
-					Return DropReply
+					Return LocalReply
 				End If
 			End If
 
@@ -74,14 +74,29 @@ Public Class ExamBoardProxy
 			SB.AppendLine("  " & "[ModifiedDateTime] [datetime] NULL, " & "")
 			SB.AppendLine("  " & "[LastSyncDateTime] [datetime] NULL)" & "") 'Last Column without comma
 
-			LocalDatabase.ExecuteLocalSQL(SB.ToString())
+			Dim CreateReply = LocalDatabase.ExecuteLocalSQL(SB.ToString())
+			If Not CreateReply.Success Then
+				LocalReply.Success = False
+				LocalReply.ErrorContext = CreateReply.ErrorContext
+				Return LocalReply
+			End If
 			' -1 is taken to mean tblSyncTables has no row for this table yet, so one is
 			' inserted; any other value already has a row, which is updated.
 			If CurrentLocalVersion = -1 Then
-				LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & SchemaVersion & ")")
+				CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & SchemaVersion & ")")
+				If Not CreateReply.Success Then
+					LocalReply.Success = False
+					LocalReply.ErrorContext = CreateReply.ErrorContext
+					Return LocalReply
+				End If
 			Else
 				'Updating version no for this table
-				LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & SchemaVersion & " where TableName = '" & TableName & "'")
+				CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & SchemaVersion & " where TableName = '" & TableName & "'")
+				If Not CreateReply.Success Then
+					LocalReply.Success = False
+					LocalReply.ErrorContext = CreateReply.ErrorContext
+					Return LocalReply
+				End If
 			End If
 			' False tells callers the table was just created and holds no rows;
 			' GetExamBoardToSyncAsync passes this flag on to GetToSyncAsync.
@@ -201,7 +216,7 @@ Public Class ExamBoardProxy
 							UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
 						Else
 							UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-							UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", syncExamBoardModel.LastSyncDateTime)
+							UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncExamBoardModel.LastSyncDateTime))
 						End If
 						Await UpdateCmd.ExecuteNonQueryAsync()
 					Catch ex As Exception
@@ -220,7 +235,7 @@ Public Class ExamBoardProxy
 							InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 							InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
 						Else
-							InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+							InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
 							InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncExamBoardModel.LastSyncDateTime))
 						End If
 						Await InsertCmd.ExecuteNonQueryAsync()
