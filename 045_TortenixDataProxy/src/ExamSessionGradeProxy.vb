@@ -64,7 +64,7 @@ Public Class ExamSessionGradeProxy
                     If Context.Success = False Then
                         ReplyContext.Success = False
                         ReplyContext.ErrorContext = Context.ErrorContext
-                        Return Context
+                        Return ReplyContext
                     End If
                 End If
 
@@ -85,24 +85,49 @@ Public Class ExamSessionGradeProxy
                 lSQLBuilder.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 lSQLBuilder.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(lSQLBuilder.ToString)
+                Dim CreateContext As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(lSQLBuilder.ToString)
+                If CreateContext.Success = False Then
+                    ReplyContext.Success = False
+                    ReplyContext.ErrorContext = CreateContext.ErrorContext
+                    Return ReplyContext
+                End If
                 lSQLBuilder = New StringBuilder
                 ' SQLite index names are shared across the whole database file. The table-name
                 ' prefix keeps the master and normal tables from clashing, and the two indexes
                 ' serve the ExamSession and ExamBoardGrade lookups.
                 lSQLBuilder.AppendLine("CREATE INDEX " & TableName & "_ExamSession On " & TableName & " (ExamSession)")
-                LocalDatabase.ExecuteLocalSQL(lSQLBuilder.ToString)
+                CreateContext = LocalDatabase.ExecuteLocalSQL(lSQLBuilder.ToString)
+                If CreateContext.Success = False Then
+                    ReplyContext.Success = False
+                    ReplyContext.ErrorContext = CreateContext.ErrorContext
+                    Return ReplyContext
+                End If
 
                 lSQLBuilder = New StringBuilder
                 lSQLBuilder.AppendLine("CREATE INDEX " & TableName & "_ExamBoardGrade On " & TableName & " (ExamBoardGrade)")
-                LocalDatabase.ExecuteLocalSQL(lSQLBuilder.ToString)
+                CreateContext = LocalDatabase.ExecuteLocalSQL(lSQLBuilder.ToString)
+                If CreateContext.Success = False Then
+                    ReplyContext.Success = False
+                    ReplyContext.ErrorContext = CreateContext.ErrorContext
+                    Return ReplyContext
+                End If
 
                 ' -1 means tblSyncTables has no row for this table yet, so one is inserted.
                 ' Otherwise the existing row's version is set.
                 If VersionContext.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                    CreateContext = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                    If CreateContext.Success = False Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = CreateContext.ErrorContext
+                        Return ReplyContext
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                    CreateContext = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                    If CreateContext.Success = False Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = CreateContext.ErrorContext
+                        Return ReplyContext
+                    End If
                 End If
                 ' False tells callers that the table was just created and holds no rows.
                 ' GetExamSessionGradeToSyncAsync passes this flag on to GetToSyncAsync.
@@ -386,7 +411,7 @@ Public Class ExamSessionGradeProxy
                             ' For a local change, ModifiedDateTime is stamped now and the model's
                             ' own LastSyncDateTime is kept.
                             updCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            updCommand.Parameters.AddWithValue("@LastSyncDateTime", insertExamSessionGrade.LastSyncDateTime)
+                            updCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", insertExamSessionGrade.LastSyncDateTime))
                         End If
                         Await updCommand.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -410,7 +435,7 @@ Public Class ExamSessionGradeProxy
                             insCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             insCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            insCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            insCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             insCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", insertExamSessionGrade.LastSyncDateTime))
                         End If
                         Await insCommand.ExecuteNonQueryAsync()
