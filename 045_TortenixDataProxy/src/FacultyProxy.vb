@@ -50,7 +50,7 @@ Public Class FacultyProxy
           If Not _dropCommandResponse.Success Then
             _validateReply.Success = False
             _validateReply.ErrorContext = _dropCommandResponse.ErrorContext
-            Return _dropCommandResponse
+            Return _validateReply
           End If
         End If
         '-----------------------------------------------------------------------------
@@ -66,14 +66,29 @@ Public Class FacultyProxy
         _createTableSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         _createTableSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
         '-----------------------------------------------------------------------------
-        LocalDatabase.ExecuteLocalSQL(_createTableSQL.ToString)
+        Dim _createCommandResponse As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(_createTableSQL.ToString)
+        If Not _createCommandResponse.Success Then
+          _validateReply.Success = False
+          _validateReply.ErrorContext = _createCommandResponse.ErrorContext
+          Return _validateReply
+        End If
         _validateReply.ReplyObject = False 'This is before Sync so need to indicate that a filters and synctables need to be reset
         ' A version of -1 means tblSyncTables has no row for this table yet, so one is inserted.
         ' Otherwise the existing row is moved to version 1.
         If _localVersionNo = -1 Then
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+          _createCommandResponse = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+          If Not _createCommandResponse.Success Then
+            _validateReply.Success = False
+            _validateReply.ErrorContext = _createCommandResponse.ErrorContext
+            Return _validateReply
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+          _createCommandResponse = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+          If Not _createCommandResponse.Success Then
+            _validateReply.Success = False
+            _validateReply.ErrorContext = _createCommandResponse.ErrorContext
+            Return _validateReply
+          End If
         End If
         '-----------------------------------------------------------------------------
       End If
@@ -208,7 +223,7 @@ Public Class FacultyProxy
               _updateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
             Else
               _updateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-              _updateCommand.Parameters.AddWithValue("@LastSyncDateTime", SyncFaculty.LastSyncDateTime)
+              _updateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{SyncFaculty.LastSyncDateTime:yyyy-MM-dd HH:mm}")
             End If
             Await _updateCommand.ExecuteNonQueryAsync() 'Update the local table with values if Update succeeds
           Catch ex As Exception
@@ -231,7 +246,7 @@ Public Class FacultyProxy
               _insertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
             Else
               '-----------------------------------------------------------------------------
-              _insertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+              _insertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
               _insertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{SyncFaculty.LastSyncDateTime:yyyy-MM-dd HH:mm}")
               '-----------------------------------------------------------------------------
             End If
