@@ -66,7 +66,7 @@ Public Class GenreProxy
 					If oDrop.Success = False Then
 						oReturn.Success = False
 						oReturn.ErrorContext = oDrop.ErrorContext
-						Return oDrop
+						Return oReturn
 					End If
 				End If
 				'create table
@@ -79,12 +79,27 @@ Public Class GenreProxy
 				oSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
 				oSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
 				oSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-				LocalDatabase.ExecuteLocalSQL(oSQL.ToString)
+				Dim oCreate As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(oSQL.ToString)
+				If oCreate.Success = False Then
+					oReturn.Success = False
+					oReturn.ErrorContext = oCreate.ErrorContext
+					Return oReturn
+				End If
 				'update table versioning - use the settings table
 				If oTableExist.ReplyObject = -1 Then
-					LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sTable & "'," & iCurrentVersionNo.ToString & ")")
+					oCreate = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sTable & "'," & iCurrentVersionNo.ToString & ")")
+					If oCreate.Success = False Then
+						oReturn.Success = False
+						oReturn.ErrorContext = oCreate.ErrorContext
+						Return oReturn
+					End If
 				Else
-					LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & iCurrentVersionNo.ToString & " where TableName = '" & sTable & "'")
+					oCreate = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & iCurrentVersionNo.ToString & " where TableName = '" & sTable & "'")
+					If oCreate.Success = False Then
+						oReturn.Success = False
+						oReturn.ErrorContext = oCreate.ErrorContext
+						Return oReturn
+					End If
 				End If
 				oReturn.ReplyObject = False
 			End If
@@ -264,7 +279,7 @@ Public Class GenreProxy
 							oEdit.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
 						Else
 							oEdit.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-							oEdit.Parameters.AddWithValue("@LastSyncDateTime", oModel.LastSyncDateTime)
+							oEdit.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", oModel.LastSyncDateTime))
 						End If
 						'execute update async
 						Await oEdit.ExecuteNonQueryAsync()
@@ -280,7 +295,7 @@ Public Class GenreProxy
 							oNew.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 							oNew.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
 						Else
-							oNew.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+							oNew.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
 							oNew.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", oModel.LastSyncDateTime))
 						End If
 						'execute content update async
