@@ -84,27 +84,57 @@ Public Class GroupEquipmentOrderProxy
                     CreateTableSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                     CreateTableSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                     CreateTableSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                    LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString)
+                    Dim CreateReply = LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString)
+                    If NOT CreateReply.Success then
+                        Reply.Success = False
+                        Reply.ErrorContext = CreateReply.ErrorContext
+                        Return Reply
+                    End If
 
 
                     CreateTableSQL = New System.Text.StringBuilder
                     CreateTableSQL.AppendLine("CREATE INDEX " & TableName & "_GroupEquipment On " & TableName & " (GroupEquipment)")
-                    LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString)
+                    CreateReply = LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString)
+                    If NOT CreateReply.Success then
+                        Reply.Success = False
+                        Reply.ErrorContext = CreateReply.ErrorContext
+                        Return Reply
+                    End If
 
                     CreateTableSQL = New System.Text.StringBuilder
                     CreateTableSQL.AppendLine("CREATE INDEX " & TableName & "_GroupMemberID On " & TableName & " (GroupMemberID)")
-                    LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString)
+                    CreateReply = LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString)
+                    If NOT CreateReply.Success then
+                        Reply.Success = False
+                        Reply.ErrorContext = CreateReply.ErrorContext
+                        Return Reply
+                    End If
 
                 CreateTableSQL = New System.Text.StringBuilder
                 CreateTableSQL.AppendLine("CREATE INDEX " & TableName & "_InvoiceTransID On " & TableName & " (InvoiceTransID)")
-                LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString)
+                CreateReply = LocalDatabase.ExecuteLocalSQL(CreateTableSQL.ToString)
+                If NOT CreateReply.Success then
+                    Reply.Success = False
+                    Reply.ErrorContext = CreateReply.ErrorContext
+                    Return Reply
+                End If
 
                 ' A version of -1 means tblSyncTables has no row for this table yet. That row
                 ' has to be inserted; an update would change nothing.
                 If sr.ReplyObject = -1 then
-                        LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',6)")
+                        CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',6)")
+                        If NOT CreateReply.Success then
+                            Reply.Success = False
+                            Reply.ErrorContext = CreateReply.ErrorContext
+                            Return Reply
+                        End If
                     Else
-                        LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=6 where TableName = '" & TableName & "'")
+                        CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=6 where TableName = '" & TableName & "'")
+                        If NOT CreateReply.Success then
+                            Reply.Success = False
+                            Reply.ErrorContext = CreateReply.ErrorContext
+                            Return Reply
+                        End If
                     End If
                 ' This tells callers such as GetGroupEquipmentOrderToSyncAsync that the local
                 ' table starts empty.
@@ -331,7 +361,7 @@ Public Class GroupEquipmentOrderProxy
                             upd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             upd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            upd.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+                            upd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Model.LastSyncDateTime))
                         End If
 
                         Await upd.ExecuteNonQueryAsync
@@ -359,7 +389,7 @@ Public Class GroupEquipmentOrderProxy
                             ins.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             ins.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            ins.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            ins.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             ins.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}",  Model.LastSyncDateTime))
                         End If
 
