@@ -53,14 +53,34 @@ Public Class GroupEquipmentProxy
                 sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim CreateReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateReply.Success Then
+                    sr.Success = False
+                    sr.ErrorContext = CreateReply.ErrorContext
+                    Return sr
+                End If
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & TableName & "_GroupID On " & TableName & " (GroupID)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateReply.Success Then
+                    sr.Success = False
+                    sr.ErrorContext = CreateReply.ErrorContext
+                    Return sr
+                End If
                 If VersioNoReply.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values (" & "'" & TableName & "',2)")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values (" & "'" & TableName & "',2)")
+                    If Not CreateReply.Success Then
+                        sr.Success = False
+                        sr.ErrorContext = CreateReply.ErrorContext
+                        Return sr
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & TableName & "'")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & TableName & "'")
+                    If Not CreateReply.Success Then
+                        sr.Success = False
+                        sr.ErrorContext = CreateReply.ErrorContext
+                        Return sr
+                    End If
                 End If
 
                 sr.ReplyObject = False
@@ -200,7 +220,7 @@ Public Class GroupEquipmentProxy
                         cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                     Else
                         cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                        cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", item.LastSyncDateTime)
+                        cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", item.LastSyncDateTime))
                     End If
                     Try
                         Await cmdUpdate.ExecuteNonQueryAsync
@@ -224,7 +244,7 @@ Public Class GroupEquipmentProxy
                         cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                     Else
-                        cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                        cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", item.LastSyncDateTime))
                     End If
                     Try
