@@ -87,34 +87,84 @@ Public Class GroupMemberBillingProxy
                 SQLCommand.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 SQLCommand.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 SQLCommand.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(SQLCommand.ToString)
+                Dim ctrslt As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQLCommand.ToString)
+                If Not (ctrslt.Success) Then
+                    src.Success = False
+                    src.ErrorContext = ctrslt.ErrorContext
+                    Return src
+                End If
                 SQLCommand = New System.Text.StringBuilder
                 SQLCommand.AppendLine("CREATE INDEX " & TableName & "_AcademicYear On " & TableName & " (AcademicYear)")
-                LocalDatabase.ExecuteLocalSQL(SQLCommand.ToString)
+                ctrslt = LocalDatabase.ExecuteLocalSQL(SQLCommand.ToString)
+                If Not (ctrslt.Success) Then
+                    src.Success = False
+                    src.ErrorContext = ctrslt.ErrorContext
+                    Return src
+                End If
                 SQLCommand = New System.Text.StringBuilder
                 SQLCommand.AppendLine("CREATE INDEX " & TableName & "_GroupMemberID On " & TableName & " (GroupMemberID)")
-                LocalDatabase.ExecuteLocalSQL(SQLCommand.ToString)
+                ctrslt = LocalDatabase.ExecuteLocalSQL(SQLCommand.ToString)
+                If Not (ctrslt.Success) Then
+                    src.Success = False
+                    src.ErrorContext = ctrslt.ErrorContext
+                    Return src
+                End If
                 SQLCommand = New System.Text.StringBuilder
                 SQLCommand.AppendLine("CREATE INDEX " & TableName & "_Debtor On " & TableName & " (Debtor)")
-                LocalDatabase.ExecuteLocalSQL(SQLCommand.ToString)
+                ctrslt = LocalDatabase.ExecuteLocalSQL(SQLCommand.ToString)
+                If Not (ctrslt.Success) Then
+                    src.Success = False
+                    src.ErrorContext = ctrslt.ErrorContext
+                    Return src
+                End If
                 SQLCommand = New System.Text.StringBuilder
                 SQLCommand.AppendLine("CREATE INDEX " & TableName & "_Bursary1 On " & TableName & " (Bursary1)")
-                LocalDatabase.ExecuteLocalSQL(SQLCommand.ToString)
+                ctrslt = LocalDatabase.ExecuteLocalSQL(SQLCommand.ToString)
+                If Not (ctrslt.Success) Then
+                    src.Success = False
+                    src.ErrorContext = ctrslt.ErrorContext
+                    Return src
+                End If
                 SQLCommand = New System.Text.StringBuilder
                 SQLCommand.AppendLine("CREATE INDEX " & TableName & "_Bursary2 On " & TableName & " (Bursary2)")
-                LocalDatabase.ExecuteLocalSQL(SQLCommand.ToString)
+                ctrslt = LocalDatabase.ExecuteLocalSQL(SQLCommand.ToString)
+                If Not (ctrslt.Success) Then
+                    src.Success = False
+                    src.ErrorContext = ctrslt.ErrorContext
+                    Return src
+                End If
                 SQLCommand = New System.Text.StringBuilder
                 SQLCommand.AppendLine("CREATE INDEX " & TableName & "_Remission On " & TableName & " (Remission)")
-                LocalDatabase.ExecuteLocalSQL(SQLCommand.ToString)
+                ctrslt = LocalDatabase.ExecuteLocalSQL(SQLCommand.ToString)
+                If Not (ctrslt.Success) Then
+                    src.Success = False
+                    src.ErrorContext = ctrslt.ErrorContext
+                    Return src
+                End If
                 SQLCommand = New System.Text.StringBuilder
                 SQLCommand.AppendLine("CREATE INDEX " & TableName & "_Package On " & TableName & " (Package)")
-                LocalDatabase.ExecuteLocalSQL(SQLCommand.ToString)
+                ctrslt = LocalDatabase.ExecuteLocalSQL(SQLCommand.ToString)
+                If Not (ctrslt.Success) Then
+                    src.Success = False
+                    src.ErrorContext = ctrslt.ErrorContext
+                    Return src
+                End If
                 ' A version number of -1 means tblSyncTables has no row for this table yet, so
                 ' a row is inserted. Any other value means a row exists and is updated.
                 If VRslt.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',10)")
+                    ctrslt = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',10)")
+                    If Not (ctrslt.Success) Then
+                        src.Success = False
+                        src.ErrorContext = ctrslt.ErrorContext
+                        Return src
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=10 where TableName = '" & TableName & "'")
+                    ctrslt = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=10 where TableName = '" & TableName & "'")
+                    If Not (ctrslt.Success) Then
+                        src.Success = False
+                        src.ErrorContext = ctrslt.ErrorContext
+                        Return src
+                    End If
                 End If
                 ' False tells callers the table was just created or rebuilt and holds no rows.
                 ' True means the existing table was kept.
@@ -420,7 +470,7 @@ inner join tblDLInvoice on tblDLInvoice.TransID=tblDLInvoiceLine.TransID", UseMa
                             UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", smdl.LastSyncDateTime)
+                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", smdl.LastSyncDateTime))
                         End If
                         Try
                             Await UpdateCommand.ExecuteNonQueryAsync
@@ -453,9 +503,7 @@ inner join tblDLInvoice on tblDLInvoice.TransID=tblDLInvoiceLine.TransID", UseMa
                             InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            ' This branch binds the Date value itself, not the formatted text
-                            ' the other branches use.
-                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", smdl.LastSyncDateTime))
                         End If
                         Try
