@@ -59,7 +59,7 @@ Public Class GroupSubjectProxy
                     If Not dResult.Success Then
                         myOR.Success = False
                         myOR.ErrorContext = dResult.ErrorContext
-                        Return dResult
+                        Return myOR
                     End If
                 End If
 
@@ -71,17 +71,37 @@ Public Class GroupSubjectProxy
                 mySB.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 mySB.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 mySB.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(mySB.ToString)
+                Dim cResult = LocalDatabase.ExecuteLocalSQL(mySB.ToString)
+                If Not cResult.Success Then
+                    myOR.Success = False
+                    myOR.ErrorContext = cResult.ErrorContext
+                    Return myOR
+                End If
                 mySB = New System.Text.StringBuilder
                 ' The index name is the table name plus "_GroupID", for example
                 ' tblGroupSubjectMaster_GroupID. It serves the GroupID lookups below.
                 mySB.AppendLine("CREATE INDEX " & myTableName & "_GroupID On " & myTableName & " (GroupID)")
-                LocalDatabase.ExecuteLocalSQL(mySB.ToString)
+                cResult = LocalDatabase.ExecuteLocalSQL(mySB.ToString)
+                If Not cResult.Success Then
+                    myOR.Success = False
+                    myOR.ErrorContext = cResult.ErrorContext
+                    Return myOR
+                End If
 
                 If myVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & myTableName & "',1)")
+                    cResult = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & myTableName & "',1)")
+                    If Not cResult.Success Then
+                        myOR.Success = False
+                        myOR.ErrorContext = cResult.ErrorContext
+                        Return myOR
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & isTableValid & " where TableName = '" & myTableName & "'")
+                    cResult = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & isTableValid & " where TableName = '" & myTableName & "'")
+                    If Not cResult.Success Then
+                        myOR.Success = False
+                        myOR.ErrorContext = cResult.ErrorContext
+                        Return myOR
+                    End If
                 End If
                 '' Creating a brand new Table so return false so data will be retrieved from server
                 myOR.ReplyObject = False
@@ -281,7 +301,7 @@ Public Class GroupSubjectProxy
                         insertSQL.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         insertSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                     Else
-                        insertSQL.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                        insertSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         insertSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncGroupSubjectModel.LastSyncDateTime))
                     End If
                     Try
