@@ -39,7 +39,7 @@ Public Class HireAssignmentProxy
                     If Not vDropResult.Success Then
                         vResult.Success = False
                         vResult.ErrorContext = vDropResult.ErrorContext
-                        Return vDropResult
+                        Return vResult
                     End If
                 End If
                 Dim vSB As Text.StringBuilder
@@ -56,18 +56,43 @@ Public Class HireAssignmentProxy
                 vSB.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 vSB.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 vSB.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(vSB.ToString)
+                Dim vCreateResult As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(vSB.ToString)
+                If Not vCreateResult.Success Then
+                    vResult.Success = False
+                    vResult.ErrorContext = vCreateResult.ErrorContext
+                    Return vResult
+                End If
                 vSB = New Text.StringBuilder
                 vSB.AppendLine("CREATE INDEX " & vTableName & "_HireID On " & vTableName & " (HireID)")
-                LocalDatabase.ExecuteLocalSQL(vSB.ToString)
+                vCreateResult = LocalDatabase.ExecuteLocalSQL(vSB.ToString)
+                If Not vCreateResult.Success Then
+                    vResult.Success = False
+                    vResult.ErrorContext = vCreateResult.ErrorContext
+                    Return vResult
+                End If
                 vSB = New Text.StringBuilder
                 vSB.AppendLine("CREATE INDEX " & vTableName & "_ResourceID On " & vTableName & " (ResourceID)")
-                LocalDatabase.ExecuteLocalSQL(vSB.ToString)
+                vCreateResult = LocalDatabase.ExecuteLocalSQL(vSB.ToString)
+                If Not vCreateResult.Success Then
+                    vResult.Success = False
+                    vResult.ErrorContext = vCreateResult.ErrorContext
+                    Return vResult
+                End If
                 If vTableVersionNo.ReplyObject = -1 Then
                     'Add version no table
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & vTableName & "',1)")
+                    vCreateResult = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & vTableName & "',1)")
+                    If Not vCreateResult.Success Then
+                        vResult.Success = False
+                        vResult.ErrorContext = vCreateResult.ErrorContext
+                        Return vResult
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & vTableName & "'")
+                    vCreateResult = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & vTableName & "'")
+                    If Not vCreateResult.Success Then
+                        vResult.Success = False
+                        vResult.ErrorContext = vCreateResult.ErrorContext
+                        Return vResult
+                    End If
                 End If
                 vResult.ReplyObject = False
             End If
@@ -229,7 +254,7 @@ left join tblContact P on P.ContactID=PupilID", UseMasterDatabase)
                             vUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             vUpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            vUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", vItem.LastSyncDateTime)
+                            vUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", vItem.LastSyncDateTime))
                         End If
                         Await vUpdateCmd.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -253,7 +278,7 @@ left join tblContact P on P.ContactID=PupilID", UseMasterDatabase)
                             vInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             vInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            vInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            vInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             vInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", vItem.LastSyncDateTime))
                         End If
                         Await vInsertCmd.ExecuteNonQueryAsync()
