@@ -64,7 +64,7 @@ Public Class HireProxy
               If InnertmpServerReplyContext.Success = False Then
                 tmpServerObjectReplyContext.Success = False
                 tmpServerObjectReplyContext.ErrorContext = InnertmpServerReplyContext.ErrorContext
-                Return InnertmpServerReplyContext
+                Return tmpServerObjectReplyContext
               End If
             End If
             sb = New System.Text.StringBuilder()
@@ -95,38 +95,88 @@ Public Class HireProxy
             sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
             sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            InnertmpServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If InnertmpServerReplyContext.Success = False Then
+              tmpServerObjectReplyContext.Success = False
+              tmpServerObjectReplyContext.ErrorContext = InnertmpServerReplyContext.ErrorContext
+              Return tmpServerObjectReplyContext
+            End If
             sb = New System.Text.StringBuilder()
             ' Index names carry the table name because SQLite index names must be unique across
             ' the whole database. This keeps the tblHire and tblHireMaster indexes from clashing.
             ' Each indexed column is one that a HireLookupBy method filters on.
             sb.AppendLine("CREATE INDEX " & TableName & "_Booker On " & TableName & " (Booker)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            InnertmpServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If InnertmpServerReplyContext.Success = False Then
+              tmpServerObjectReplyContext.Success = False
+              tmpServerObjectReplyContext.ErrorContext = InnertmpServerReplyContext.ErrorContext
+              Return tmpServerObjectReplyContext
+            End If
             sb = New System.Text.StringBuilder()
             sb.AppendLine("CREATE INDEX " & TableName & "_ServiceType On " & TableName & " (ServiceType)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            InnertmpServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If InnertmpServerReplyContext.Success = False Then
+              tmpServerObjectReplyContext.Success = False
+              tmpServerObjectReplyContext.ErrorContext = InnertmpServerReplyContext.ErrorContext
+              Return tmpServerObjectReplyContext
+            End If
             sb = New System.Text.StringBuilder()
             sb.AppendLine("CREATE INDEX " & TableName & "_HirerID On " & TableName & " (HirerID)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            InnertmpServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If InnertmpServerReplyContext.Success = False Then
+              tmpServerObjectReplyContext.Success = False
+              tmpServerObjectReplyContext.ErrorContext = InnertmpServerReplyContext.ErrorContext
+              Return tmpServerObjectReplyContext
+            End If
             sb = New System.Text.StringBuilder()
             sb.AppendLine("CREATE INDEX " & TableName & "_ResourceGroup On " & TableName & " (ResourceGroup)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            InnertmpServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If InnertmpServerReplyContext.Success = False Then
+              tmpServerObjectReplyContext.Success = False
+              tmpServerObjectReplyContext.ErrorContext = InnertmpServerReplyContext.ErrorContext
+              Return tmpServerObjectReplyContext
+            End If
             sb = New System.Text.StringBuilder()
             sb.AppendLine("CREATE INDEX " & TableName & "_PupilID On " & TableName & " (PupilID)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            InnertmpServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If InnertmpServerReplyContext.Success = False Then
+              tmpServerObjectReplyContext.Success = False
+              tmpServerObjectReplyContext.ErrorContext = InnertmpServerReplyContext.ErrorContext
+              Return tmpServerObjectReplyContext
+            End If
             sb = New System.Text.StringBuilder()
             sb.AppendLine("CREATE INDEX " & TableName & "_ActivityRate On " & TableName & " (ActivityRate)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            InnertmpServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If InnertmpServerReplyContext.Success = False Then
+              tmpServerObjectReplyContext.Success = False
+              tmpServerObjectReplyContext.ErrorContext = InnertmpServerReplyContext.ErrorContext
+              Return tmpServerObjectReplyContext
+            End If
             sb = New System.Text.StringBuilder()
             sb.AppendLine("CREATE INDEX " & TableName & "_AdditionalInformationForm On " & TableName & " (AdditionalInformationForm)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            InnertmpServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If InnertmpServerReplyContext.Success = False Then
+              tmpServerObjectReplyContext.Success = False
+              tmpServerObjectReplyContext.ErrorContext = InnertmpServerReplyContext.ErrorContext
+              Return tmpServerObjectReplyContext
+            End If
             ' A stored version of -1 is treated as meaning tblSyncTables has no row for this table
             ' yet, so one is inserted. Any other value means the row exists and only its VersionNo
             ' is overwritten.
             If DBVersionNoMaybeOutofScope.ReplyObject = -1 Then
-              LocalDatabase.ExecuteLocalSQL(String.Concat("Insert into tblSyncTables values ('", TableName, "',", CurrentVersionNo, ")"))
+              InnertmpServerReplyContext = LocalDatabase.ExecuteLocalSQL(String.Concat("Insert into tblSyncTables values ('", TableName, "',", CurrentVersionNo, ")"))
+              If InnertmpServerReplyContext.Success = False Then
+                tmpServerObjectReplyContext.Success = False
+                tmpServerObjectReplyContext.ErrorContext = InnertmpServerReplyContext.ErrorContext
+                Return tmpServerObjectReplyContext
+              End If
             Else
-              LocalDatabase.ExecuteLocalSQL(String.Concat("Update tblSyncTables Set VersionNo=", CurrentVersionNo, " where TableName = '", TableName, "'"))
+              InnertmpServerReplyContext = LocalDatabase.ExecuteLocalSQL(String.Concat("Update tblSyncTables Set VersionNo=", CurrentVersionNo, " where TableName = '", TableName, "'"))
+              If InnertmpServerReplyContext.Success = False Then
+                tmpServerObjectReplyContext.Success = False
+                tmpServerObjectReplyContext.ErrorContext = InnertmpServerReplyContext.ErrorContext
+                Return tmpServerObjectReplyContext
+              End If
             End If
             ' False tells the caller the table was just created empty. True means it already
             ' matched CurrentVersionNo and was left as it was.
@@ -427,7 +477,7 @@ inner join tblContact PC on PC.ContactID = PupilId"
               UpdateSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
             Else
               UpdateSQLCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-              UpdateSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", syncHireModel.LastSyncDateTime)
+              UpdateSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncHireModel.LastSyncDateTime))
             End If
             Await UpdateSQLCommand.ExecuteNonQueryAsync()
           Catch ex As Exception
@@ -461,7 +511,7 @@ inner join tblContact PC on PC.ContactID = PupilId"
               InsertSQLCommand.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
               InsertSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
             Else
-              InsertSQLCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+              InsertSQLCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
               InsertSQLCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncHireModel.LastSyncDateTime))
             End If
             Await InsertSQLCommand.ExecuteNonQueryAsync()
