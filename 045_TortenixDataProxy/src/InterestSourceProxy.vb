@@ -43,11 +43,26 @@ Public Class InterestSourceProxy
 				sbSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
 				sbSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
 				sbSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-				LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+				Dim CreateResult As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+				If CreateResult.Success = False Then
+					ReturnValue.Success = False
+					ReturnValue.ErrorContext = CreateResult.ErrorContext
+					Return ReturnValue
+				End If
 				If currentVersion.ReplyObject = -1 Then
-					LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & objectName & "',1)")
+					CreateResult = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & objectName & "',1)")
+					If CreateResult.Success = False Then
+						ReturnValue.Success = False
+						ReturnValue.ErrorContext = CreateResult.ErrorContext
+						Return ReturnValue
+					End If
 				Else
-					LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & objectName & "'")
+					CreateResult = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & objectName & "'")
+					If CreateResult.Success = False Then
+						ReturnValue.Success = False
+						ReturnValue.ErrorContext = CreateResult.ErrorContext
+						Return ReturnValue
+					End If
 				End If
 				ReturnValue.ReplyObject = False
 			End If
@@ -141,7 +156,7 @@ Public Class InterestSourceProxy
 										UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
 									Else
 										UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-										UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", currentModel.LastSyncDateTime)
+										UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", currentModel.LastSyncDateTime))
 									End If
 									Await UpdateCommand.ExecuteNonQueryAsync().ConfigureAwait(False)
 								Catch ex As Exception
@@ -160,7 +175,7 @@ Public Class InterestSourceProxy
 										InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 										InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
 									Else
-										InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+										InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
 										InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", currentModel.LastSyncDateTime))
 									End If
 									Await InsertCommand.ExecuteNonQueryAsync().ConfigureAwait(False)
