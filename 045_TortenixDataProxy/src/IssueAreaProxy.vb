@@ -72,7 +72,7 @@ Public Class IssueAreaProxy
 
 					iReply.ErrorContext = iSQLiteReply.ErrorContext
 
-					Return iSQLiteReply
+					Return iReply
 
 				End If
 			End If
@@ -93,12 +93,27 @@ Public Class IssueAreaProxy
 
 			cSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-			LocalDatabase.ExecuteLocalSQL(cSQL.ToString)
+			Dim iCreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(cSQL.ToString)
+			If iCreateReply.Success = False Then
+				iReply.Success = False
+				iReply.ErrorContext = iCreateReply.ErrorContext
+				Return iReply
+			End If
 
 			If cVersionReply.ReplyObject = -1 Then
-				LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ctblName & "',1)")
+				iCreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ctblName & "',1)")
+				If iCreateReply.Success = False Then
+					iReply.Success = False
+					iReply.ErrorContext = iCreateReply.ErrorContext
+					Return iReply
+				End If
 			Else
-				LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & ctblName & "'")
+				iCreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & ctblName & "'")
+				If iCreateReply.Success = False Then
+					iReply.Success = False
+					iReply.ErrorContext = iCreateReply.ErrorContext
+					Return iReply
+				End If
 			End If
 
 			iReply.ReplyObject = False
@@ -292,7 +307,7 @@ End Function
 						commandUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
 					Else
 						commandUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-						commandUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncModel.LastSyncDateTime)
+						commandUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{syncModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
 					End If
 
 					Try
@@ -320,7 +335,7 @@ End Function
 				commandInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 				commandInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
 			Else
-				commandInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+				commandInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
 				commandInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{syncModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
 			End If
 
