@@ -16,7 +16,7 @@ Public Class IssueEventAttachmentProxy
 #Region " Local Table Routines "
     ''' <summary>
     ''' Returns True when the table was already valid, and False when it was just created. Success
-    ''' is false only if a check or the drop failed.
+    ''' is false only if a check, the drop or a create statement failed.
     ''' </summary>
     Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As ServerObjectReplyContext(Of Boolean)
         Dim rc As New ServerObjectReplyContext(Of Boolean)
@@ -45,7 +45,7 @@ Public Class IssueEventAttachmentProxy
                     If (Not dropRc.Success) Then
                         rc.Success = False
                         rc.ErrorContext = dropRc.ErrorContext
-                        Return dropRc
+                        Return rc
                     End If
                 End If
                 Dim sql As New System.Text.StringBuilder
@@ -57,17 +57,37 @@ Public Class IssueEventAttachmentProxy
                 sql.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                Dim createRc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If (Not createRc.Success) Then
+                    rc.Success = False
+                    rc.ErrorContext = createRc.ErrorContext
+                    Return rc
+                End If
                 sql = New System.Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & tableName & "_IssueEventID On " & tableName & " (IssueEventID)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createRc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If (Not createRc.Success) Then
+                    rc.Success = False
+                    rc.ErrorContext = createRc.ErrorContext
+                    Return rc
+                End If
                 ' A stored version of -1 gets a new tblSyncTables row; any other value updates the
                 ' row already there. Inserting when a row exists would leave two version rows for
                 ' one table.
                 If (vRC.ReplyObject = -1) Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tableName & "'," & versionNo & ")")
+                    createRc = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tableName & "'," & versionNo & ")")
+                    If (Not createRc.Success) Then
+                        rc.Success = False
+                        rc.ErrorContext = createRc.ErrorContext
+                        Return rc
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & versionNo & " where TableName = '" & tableName & "'")
+                    createRc = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & versionNo & " where TableName = '" & tableName & "'")
+                    If (Not createRc.Success) Then
+                        rc.Success = False
+                        rc.ErrorContext = createRc.ErrorContext
+                        Return rc
+                    End If
                 End If
 
                 ' False tells the caller the table was just created and holds no rows.
@@ -224,7 +244,7 @@ Public Class IssueEventAttachmentProxy
                             UpdCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             UpdCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            UpdCmd.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                            UpdCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await UpdCmd.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -244,7 +264,7 @@ Public Class IssueEventAttachmentProxy
                             InsCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            InsCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            InsCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             InsCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await InsCmd.ExecuteNonQueryAsync()
