@@ -60,7 +60,7 @@ Public Class IssueKnownProxy
 					If Not replyRemove.Success Then
 						objReplyContext.Success = False
 						objReplyContext.ErrorContext = replyRemove.ErrorContext
-						Return CType(replyRemove, ServerObjectReplyContext(Of Boolean))
+						Return objReplyContext
 					End If
 				End If
 				'Create a new local database
@@ -80,13 +80,28 @@ Public Class IssueKnownProxy
 				sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
 				sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-				LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				Dim replyCreate As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				If Not replyCreate.Success Then
+					objReplyContext.Success = False
+					objReplyContext.ErrorContext = replyCreate.ErrorContext
+					Return objReplyContext
+				End If
 
 				' Update the tblSyncTables with the new version number
 				If replyVersion.ReplyObject = -1 Then
-					LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tableName & "'," & tableVersion.ToString & ")")
+					replyCreate = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tableName & "'," & tableVersion.ToString & ")")
+					If Not replyCreate.Success Then
+						objReplyContext.Success = False
+						objReplyContext.ErrorContext = replyCreate.ErrorContext
+						Return objReplyContext
+					End If
 				Else
-					LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & tableVersion.ToString & " where TableName = '" & tableName & "'")
+					replyCreate = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & tableVersion.ToString & " where TableName = '" & tableName & "'")
+					If Not replyCreate.Success Then
+						objReplyContext.Success = False
+						objReplyContext.ErrorContext = replyCreate.ErrorContext
+						Return objReplyContext
+					End If
 				End If
 
 				' Flag to the caller that a new table was created
@@ -304,7 +319,7 @@ Public Class IssueKnownProxy
 							sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
 						Else
 							sqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-							sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+							sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
 						End If
 						Await sqlUpdate.ExecuteNonQueryAsync()
 					Catch ex As Exception
@@ -330,7 +345,7 @@ Public Class IssueKnownProxy
 							sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 							sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
 						Else
-							sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+							sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
 							sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
 						End If
 						Await sqlInsert.ExecuteNonQueryAsync()
