@@ -34,7 +34,7 @@ Public Class IssueSeverityProxy
                     If Not dbRVal.Success Then
                         rVal.Success = False
                         rVal.ErrorContext = dbRVal.ErrorContext
-                        Return CType(dbRVal, ServerObjectReplyContext(Of Boolean))
+                        Return rVal
                     End If
                 End If
                 'Create Table
@@ -48,11 +48,26 @@ Public Class IssueSeverityProxy
                 SQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 SQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 SQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                Dim crRVal As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                If Not crRVal.Success Then
+                    rVal.Success = False
+                    rVal.ErrorContext = crRVal.ErrorContext
+                    Return rVal
+                End If
                 If objVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ObjectName & "'," & LocalTableVersion.ToString & ")")
+                    crRVal = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ObjectName & "'," & LocalTableVersion.ToString & ")")
+                    If Not crRVal.Success Then
+                        rVal.Success = False
+                        rVal.ErrorContext = crRVal.ErrorContext
+                        Return rVal
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & LocalTableVersion.ToString & " where TableName = '" & ObjectName & "'")
+                    crRVal = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & LocalTableVersion.ToString & " where TableName = '" & ObjectName & "'")
+                    If Not crRVal.Success Then
+                        rVal.Success = False
+                        rVal.ErrorContext = crRVal.ErrorContext
+                        Return rVal
+                    End If
                 End If
                 rVal.ReplyObject = False
             End If
@@ -176,7 +191,7 @@ syncIssueSeverityModels As List(Of syncIssueSeverityModel),
                             cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncIssueSeverityModel.LastSyncDateTime)
+                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncIssueSeverityModel.LastSyncDateTime))
                         End If
                         Await cmdUpdate.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -197,7 +212,7 @@ syncIssueSeverityModels As List(Of syncIssueSeverityModel),
                             cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncIssueSeverityModel.LastSyncDateTime))
                         End If
                         Await cmdInsert.ExecuteNonQueryAsync
