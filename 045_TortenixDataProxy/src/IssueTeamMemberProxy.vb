@@ -42,7 +42,7 @@ Public Class IssueTeamMemberProxy
         If Not dropContext.Success Then
           returnObject.Success = false
           returnObject.ErrorContext = dropContext.ErrorContext
-          Return dropContext
+          Return returnObject
         End If
       End If
 
@@ -55,18 +55,43 @@ Public Class IssueTeamMemberProxy
       sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
       sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-      LocalDatabase.ExecuteLocalSQL(sb.ToString)
+      Dim createContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+      If Not createContext.Success Then
+        returnObject.Success = false
+        returnObject.ErrorContext = createContext.ErrorContext
+        Return returnObject
+      End If
       sb = New System.Text.StringBuilder
       sb.AppendLine("CREATE INDEX " & lower & "_IssueTeam On " & lower & " (IssueTeam)")
-      LocalDatabase.ExecuteLocalSQL(sb.ToString)
+      createContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+      If Not createContext.Success Then
+        returnObject.Success = false
+        returnObject.ErrorContext = createContext.ErrorContext
+        Return returnObject
+      End If
       sb = New System.Text.StringBuilder
       sb.AppendLine("CREATE INDEX " & lower & "_UserID On " & lower & " (UserID)")
-      LocalDatabase.ExecuteLocalSQL(sb.ToString)
+      createContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+      If Not createContext.Success Then
+        returnObject.Success = false
+        returnObject.ErrorContext = createContext.ErrorContext
+        Return returnObject
+      End If
 
       If tableVersionNoContext.ReplyObject = -1 Then
-        LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & lower & "',1)")
+        createContext = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & lower & "',1)")
+        If Not createContext.Success Then
+          returnObject.Success = false
+          returnObject.ErrorContext = createContext.ErrorContext
+          Return returnObject
+        End If
       Else
-        LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & lower & "'")
+        createContext = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & lower & "'")
+        If Not createContext.Success Then
+          returnObject.Success = false
+          returnObject.ErrorContext = createContext.ErrorContext
+          Return returnObject
+        End If
       End If
       returnObject.ReplyObject = False
     End If
@@ -209,7 +234,7 @@ Public Class IssueTeamMemberProxy
               updCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
             Else
               updCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-              updCmd.Parameters.AddWithValue("@LastSyncDateTime", itm.LastSyncDateTime)
+              updCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", itm.LastSyncDateTime))
             End If
             await updCmd.ExecuteNonQueryAsync
           Catch ex As Exception
@@ -228,7 +253,7 @@ Public Class IssueTeamMemberProxy
               insCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
               insCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
             Else
-              insCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+              insCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
               insCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", itm.LastSyncDateTime))
             End If
             await insCmd.ExecuteNonQueryAsync
