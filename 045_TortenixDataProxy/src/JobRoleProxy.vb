@@ -45,7 +45,7 @@ Public Class JobRoleProxy
           If Not DropResult.Success Then
             ValidateLocalTable.Success = False
             ValidateLocalTable.ErrorContext = DropResult.ErrorContext
-            Return DropResult
+            Return ValidateLocalTable
           End If
         End If
         Dim sql As New Text.StringBuilder
@@ -58,13 +58,28 @@ Public Class JobRoleProxy
         sql.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        Dim CreateResult = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If Not CreateResult.Success Then
+          ValidateLocalTable.Success = False
+          ValidateLocalTable.ErrorContext = CreateResult.ErrorContext
+          Return ValidateLocalTable
+        End If
         ' A version number of -1 means tblSyncTables has no row for this table yet, so one is
         ' inserted. Otherwise the existing row is moved to the new version.
         If VersionNo.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & ExpectedVersionNo & ")")
+          CreateResult = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & ExpectedVersionNo & ")")
+          If Not CreateResult.Success Then
+            ValidateLocalTable.Success = False
+            ValidateLocalTable.ErrorContext = CreateResult.ErrorContext
+            Return ValidateLocalTable
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & ExpectedVersionNo & " where TableName = '" & TableName & "'")
+          CreateResult = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & ExpectedVersionNo & " where TableName = '" & TableName & "'")
+          If Not CreateResult.Success Then
+            ValidateLocalTable.Success = False
+            ValidateLocalTable.ErrorContext = CreateResult.ErrorContext
+            Return ValidateLocalTable
+          End If
         End If
         ValidateLocalTable.ReplyObject = False
       End If
@@ -229,7 +244,7 @@ Public Class JobRoleProxy
               UpdateRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
             Else
               UpdateRecord.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-              UpdateRecord.Parameters.AddWithValue("@LastSyncDateTime", syncJobRoleModel.LastSyncDateTime)
+              UpdateRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncJobRoleModel.LastSyncDateTime))
             End If
             Await UpdateRecord.ExecuteNonQueryAsync
           Catch ex As Exception
@@ -249,7 +264,7 @@ Public Class JobRoleProxy
               InsertRecord.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
               InsertRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
             Else
-              InsertRecord.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+              InsertRecord.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
               InsertRecord.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncJobRoleModel.LastSyncDateTime))
             End If
             Await InsertRecord.ExecuteNonQueryAsync
