@@ -39,7 +39,7 @@ Public Class LanguageProxy
                     If Not (DropReply.Success) Then
                         cReply.Success = False
                         cReply.ErrorContext = DropReply.ErrorContext
-                        Return DropReply
+                        Return cReply
                     End If
                 End If
 
@@ -54,12 +54,27 @@ Public Class LanguageProxy
                 cSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 cSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(cSQL.ToString)
+                Dim CreateReply = LocalDatabase.ExecuteLocalSQL(cSQL.ToString)
+                If Not (CreateReply.Success) Then
+                    cReply.Success = False
+                    cReply.ErrorContext = CreateReply.ErrorContext
+                    Return cReply
+                End If
 
                 If (cVer.ReplyObject = -1) Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & TableVesion.ToString & ")")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & TableVesion.ToString & ")")
+                    If Not (CreateReply.Success) Then
+                        cReply.Success = False
+                        cReply.ErrorContext = CreateReply.ErrorContext
+                        Return cReply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVesion.ToString & " where TableName = '" & TableName & "'")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVesion.ToString & " where TableName = '" & TableName & "'")
+                    If Not (CreateReply.Success) Then
+                        cReply.Success = False
+                        cReply.ErrorContext = CreateReply.ErrorContext
+                        Return cReply
+                    End If
                 End If
                 cReply.ReplyObject = False
 
@@ -172,7 +187,7 @@ Public Class LanguageProxy
                         UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                     Else
                         UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-                        UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", syncLanguageModel.LastSyncDateTime)
+                        UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{syncLanguageModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                     End If
 
                     Try
@@ -196,7 +211,7 @@ Public Class LanguageProxy
                         InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                     Else
-                        InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                        InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{syncLanguageModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                     End If
 
