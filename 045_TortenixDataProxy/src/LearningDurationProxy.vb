@@ -32,7 +32,7 @@ Public Class LearningDurationProxy
           If Not xSrc.Success Then
             rc.Success = False
             rc.ErrorContext = xSrc.ErrorContext
-            Return xSrc
+            Return rc
           End If
         End If
         'Create the new table
@@ -45,12 +45,27 @@ Public Class LearningDurationProxy
         SQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         SQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         SQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        Dim cSrc = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+        If Not cSrc.Success Then
+          rc.Success = False
+          rc.ErrorContext = cSrc.ErrorContext
+          Return rc
+        End If
         'Update or add the version number to the SyncTable
         If src.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTable & "',2)")
+          cSrc = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTable & "',2)")
+          If Not cSrc.Success Then
+            rc.Success = False
+            rc.ErrorContext = cSrc.ErrorContext
+            Return rc
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & LocalTable & "'")
+          cSrc = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & LocalTable & "'")
+          If Not cSrc.Success Then
+            rc.Success = False
+            rc.ErrorContext = cSrc.ErrorContext
+            Return rc
+          End If
         End If
         rc.ReplyObject = False
       End If
@@ -183,7 +198,7 @@ Public Class LearningDurationProxy
               cmdUpDate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
             Else
               cmdUpDate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now)) 'This is our record modified value
-              cmdUpDate.Parameters.AddWithValue("@LastSyncDateTime", ldm.LastSyncDateTime)
+              cmdUpDate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", ldm.LastSyncDateTime))
             End If
             Await cmdUpDate.ExecuteNonQueryAsync
           Catch ex As Exception
@@ -204,7 +219,7 @@ Public Class LearningDurationProxy
               cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
               cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
             Else
-              cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now) 'This is our record modified value
+              cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now)) 'This is our record modified value
               cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", ldm.LastSyncDateTime))
             End If
             Await cmdInsert.ExecuteNonQueryAsync
