@@ -40,7 +40,7 @@ Public Class LearningMethodProxy
                     If Not drc.Success Then
                         RC.Success = False
                         RC.ErrorContext = drc.ErrorContext
-                        Return drc
+                        Return RC
                     End If
                 End If
                 Dim sb As New StringBuilder
@@ -51,11 +51,26 @@ Public Class LearningMethodProxy
                 sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim crc As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not crc.Success Then
+                    RC.Success = False
+                    RC.ErrorContext = crc.ErrorContext
+                    Return RC
+                End If
                 If LVRC.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TN & "'," & TargetVersion & ")")
+                    crc = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TN & "'," & TargetVersion & ")")
+                    If Not crc.Success Then
+                        RC.Success = False
+                        RC.ErrorContext = crc.ErrorContext
+                        Return RC
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TargetVersion & " where TableName = '" & TN & "'")
+                    crc = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TargetVersion & " where TableName = '" & TN & "'")
+                    If Not crc.Success Then
+                        RC.Success = False
+                        RC.ErrorContext = crc.ErrorContext
+                        Return RC
+                    End If
                 End If
                 RC.ReplyObject = False
             End If
@@ -200,7 +215,7 @@ Public Class LearningMethodProxy
                             UpdateSQLite.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         Else
                             UpdateSQLite.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-                            UpdateSQLite.Parameters.AddWithValue("@LastSyncDateTime", LearningMethodModel.LastSyncDateTime)
+                            UpdateSQLite.Parameters.AddWithValue("@LastSyncDateTime", $"{LearningMethodModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         Await UpdateSQLite.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -219,7 +234,7 @@ Public Class LearningMethodProxy
                             InsertSQLite.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertSQLite.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         Else
-                            InsertSQLite.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            InsertSQLite.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                             InsertSQLite.Parameters.AddWithValue("@LastSyncDateTime", $"{LearningMethodModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         Await InsertSQLite.ExecuteNonQueryAsync()
