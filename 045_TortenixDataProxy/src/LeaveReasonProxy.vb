@@ -71,15 +71,30 @@ Public Class LeaveReasonProxy
         CreateTableScript.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         CreateTableScript.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         CreateTableScript.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        LocalDatabase.ExecuteLocalSQL(CreateTableScript.ToString)
+        Dim CreateScript As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(CreateTableScript.ToString)
+        If Not CreateScript.Success Then
+          retVal.Success = False
+          retVal.ErrorContext = CreateScript.ErrorContext
+          Return retVal
+        End If
 
         ' A version of -1 is taken to mean tblSyncTables has no row for this table yet, so one is
         ' inserted. Otherwise the existing row's version is set to 1.
         If CurrentVersionNo.ReplyObject = -1 Then
 
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+          CreateScript = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+          If Not CreateScript.Success Then
+            retVal.Success = False
+            retVal.ErrorContext = CreateScript.ErrorContext
+            Return retVal
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+          CreateScript = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+          If Not CreateScript.Success Then
+            retVal.Success = False
+            retVal.ErrorContext = CreateScript.ErrorContext
+            Return retVal
+          End If
         End If
         ' False means the table was created during this call. GetLeaveReasonToSyncAsync passes
         ' this flag straight on to GetToSyncAsync.
@@ -310,7 +325,7 @@ Public Class LeaveReasonProxy
                 ' A local change is flagged by stamping ModifiedDateTime with now, while the
                 ' model's own LastSyncDateTime is kept.
                 UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", syncLeaveReasonModel.LastSyncDateTime)
+                UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncLeaveReasonModel.LastSyncDateTime))
               End If
 
 
@@ -338,7 +353,7 @@ Public Class LeaveReasonProxy
                 InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                 InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
               Else
-                InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                 InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncLeaveReasonModel.LastSyncDateTime))
               End If
 
