@@ -36,7 +36,7 @@ Public Class LedgerCodeProxy
                     If Not DropResults.Success Then
                         ReplyContext.Success = False
                         ReplyContext.ErrorContext = DropResults.ErrorContext
-                        Return DropResults
+                        Return ReplyContext
                     End If
                 End If
                 Dim SQL As New StringBuilder
@@ -48,11 +48,26 @@ Public Class LedgerCodeProxy
                 SQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 SQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 SQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                Dim CreateResults As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                If Not CreateResults.Success Then
+                    ReplyContext.Success = False
+                    ReplyContext.ErrorContext = CreateResults.ErrorContext
+                    Return ReplyContext
+                End If
                 If LocalObjectVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',4)")
+                    CreateResults = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',4)")
+                    If Not CreateResults.Success Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = CreateResults.ErrorContext
+                        Return ReplyContext
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=4 where TableName = '" & TableName & "'")
+                    CreateResults = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=4 where TableName = '" & TableName & "'")
+                    If Not CreateResults.Success Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = CreateResults.ErrorContext
+                        Return ReplyContext
+                    End If
                 End If
                 ReplyContext.ReplyObject = False
             End If
@@ -153,7 +168,7 @@ Public Class LedgerCodeProxy
                         UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                     Else
                         UpdateCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                        UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", syncModel.LastSyncDateTime)
+                        UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncModel.LastSyncDateTime))
                     End If
                     Try
                         Await UpdateCMD.ExecuteNonQueryAsync
@@ -173,7 +188,7 @@ Public Class LedgerCodeProxy
                         InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                     Else
-                        InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                        InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncModel.LastSyncDateTime))
                     End If
                     Try
