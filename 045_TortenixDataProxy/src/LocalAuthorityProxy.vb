@@ -56,7 +56,7 @@ Public Class LocalAuthorityProxy
                     If Not rplDropTable.Success Then
                         Reply.Success = False
                         Reply.ErrorContext = rplDropTable.ErrorContext
-                        Return rplDropTable
+                        Return Reply
                     End If
                 End If
                 Dim sql As New StringBuilder
@@ -68,12 +68,27 @@ Public Class LocalAuthorityProxy
                 sql.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString())
+                Dim rplCreateTable = LocalDatabase.ExecuteLocalSQL(sql.ToString())
+                If Not rplCreateTable.Success Then
+                    Reply.Success = False
+                    Reply.ErrorContext = rplCreateTable.ErrorContext
+                    Return Reply
+                End If
 
                 If rplVersionNumber.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & objectVersionNo & ")")
+                    rplCreateTable = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & objectVersionNo & ")")
+                    If Not rplCreateTable.Success Then
+                        Reply.Success = False
+                        Reply.ErrorContext = rplCreateTable.ErrorContext
+                        Return Reply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & objectVersionNo & " where TableName = '" & TableName & "'")
+                    rplCreateTable = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & objectVersionNo & " where TableName = '" & TableName & "'")
+                    If Not rplCreateTable.Success Then
+                        Reply.Success = False
+                        Reply.ErrorContext = rplCreateTable.ErrorContext
+                        Return Reply
+                    End If
                 End If
                 Reply.ReplyObject = False
             End If
@@ -204,7 +219,7 @@ Public Class LocalAuthorityProxy
                             cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", model.LastSyncDateTime))
                         End If
 
                         Await cmdUpdate.ExecuteNonQueryAsync()
@@ -228,7 +243,7 @@ Public Class LocalAuthorityProxy
                             cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", model.LastSyncDateTime))
                         End If
 
