@@ -172,7 +172,7 @@ Partial Public Class MarketingListProxy
                             sqliteCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             sqliteCmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            sqliteCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncMarketingListModel.LastSyncDateTime)
+                            sqliteCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncMarketingListModel.LastSyncDateTime))
                         End If
                         Await sqliteCmdUpdate.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -193,7 +193,7 @@ Partial Public Class MarketingListProxy
                             sqliteCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             sqliteCmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            sqliteCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            sqliteCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             sqliteCmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncMarketingListModel.LastSyncDateTime))
                         End If
                         Await sqliteCmdInsert.ExecuteNonQueryAsync
