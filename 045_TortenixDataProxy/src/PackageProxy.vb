@@ -46,7 +46,7 @@ Public Class PackageProxy
                 If lvrResult.Success = False Then
                     lvrReply.Success = False
                     lvrReply.ErrorContext = lvrResult.ErrorContext
-                    Return lvrResult
+                    Return lvrReply
                 End If
             End If
 
@@ -61,32 +61,72 @@ Public Class PackageProxy
                 lvSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 lvSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 lvSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(lvSQL.ToString)
+                lvrResult = LocalDatabase.ExecuteLocalSQL(lvSQL.ToString)
+                If lvrResult.Success = False Then
+                    lvrReply.Success = False
+                    lvrReply.ErrorContext = lvrResult.ErrorContext
+                    Return lvrReply
+                End If
 
                 lvSQL = New StringBuilder
                 lvSQL.AppendLine("CREATE INDEX " & lvTableName & "_Debtor On " & lvTableName & " (Debtor)")
-                LocalDatabase.ExecuteLocalSQL(lvSQL.ToString)
+                lvrResult = LocalDatabase.ExecuteLocalSQL(lvSQL.ToString)
+                If lvrResult.Success = False Then
+                    lvrReply.Success = False
+                    lvrReply.ErrorContext = lvrResult.ErrorContext
+                    Return lvrReply
+                End If
 
                 lvSQL = New StringBuilder
                 lvSQL.AppendLine("CREATE INDEX " & lvTableName & "_PupilID On " & lvTableName & " (PupilID)")
-                LocalDatabase.ExecuteLocalSQL(lvSQL.ToString)
+                lvrResult = LocalDatabase.ExecuteLocalSQL(lvSQL.ToString)
+                If lvrResult.Success = False Then
+                    lvrReply.Success = False
+                    lvrReply.ErrorContext = lvrResult.ErrorContext
+                    Return lvrReply
+                End If
 
                 lvSQL = New StringBuilder
                 lvSQL.AppendLine("CREATE INDEX " & lvTableName & "_AcademicYear On " & lvTableName & " (AcademicYear)")
-                LocalDatabase.ExecuteLocalSQL(lvSQL.ToString)
+                lvrResult = LocalDatabase.ExecuteLocalSQL(lvSQL.ToString)
+                If lvrResult.Success = False Then
+                    lvrReply.Success = False
+                    lvrReply.ErrorContext = lvrResult.ErrorContext
+                    Return lvrReply
+                End If
 
                 lvSQL = New StringBuilder
                 lvSQL.AppendLine("CREATE INDEX " & lvTableName & "_InvoiceTransID On " & lvTableName & " (InvoiceTransID)")
-                LocalDatabase.ExecuteLocalSQL(lvSQL.ToString)
+                lvrResult = LocalDatabase.ExecuteLocalSQL(lvSQL.ToString)
+                If lvrResult.Success = False Then
+                    lvrReply.Success = False
+                    lvrReply.ErrorContext = lvrResult.ErrorContext
+                    Return lvrReply
+                End If
 
                 lvSQL = New StringBuilder
                 lvSQL.AppendLine("CREATE INDEX " & lvTableName & "_PupilIDAcademicYear On " & lvTableName & " (PupilID,AcademicYear)")
-                LocalDatabase.ExecuteLocalSQL(lvSQL.ToString)
+                lvrResult = LocalDatabase.ExecuteLocalSQL(lvSQL.ToString)
+                If lvrResult.Success = False Then
+                    lvrReply.Success = False
+                    lvrReply.ErrorContext = lvrResult.ErrorContext
+                    Return lvrReply
+                End If
 
             If lvVersionNoResult.ReplyObject = -1 Then
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & lvTableName & "'," & lvTargetVersionNo & ")")
+                lvrResult = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & lvTableName & "'," & lvTargetVersionNo & ")")
+                If lvrResult.Success = False Then
+                    lvrReply.Success = False
+                    lvrReply.ErrorContext = lvrResult.ErrorContext
+                    Return lvrReply
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & lvTargetVersionNo & " where TableName = '" & lvTableName & "'")
+                lvrResult = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & lvTargetVersionNo & " where TableName = '" & lvTableName & "'")
+                If lvrResult.Success = False Then
+                    lvrReply.Success = False
+                    lvrReply.ErrorContext = lvrResult.ErrorContext
+                    Return lvrReply
+                End If
             End If
             lvrReply.ReplyObject = False
         End If
@@ -299,7 +339,7 @@ Public Class PackageProxy
                                 lvUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             Else
                                 lvUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                                lvUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", syncPackageModel.LastSyncDateTime)
+                                lvUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncPackageModel.LastSyncDateTime))
                             End If
 
                             Await lvUpdateCommand.ExecuteNonQueryAsync
@@ -325,7 +365,7 @@ Public Class PackageProxy
                                 lvInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 lvInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             Else
-                                lvInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                lvInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                                 lvInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncPackageModel.LastSyncDateTime))
                             End If
 
