@@ -36,7 +36,7 @@ Public Class PayScalePointProxy
                     If r.Success = False Then
                         orc.Success = False
                         orc.ErrorContext = r.ErrorContext
-                        Return r
+                        Return orc
                     End If
                 End If
 
@@ -62,16 +62,36 @@ Public Class PayScalePointProxy
                 sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim c = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If c.Success = False Then
+                    orc.Success = False
+                    orc.ErrorContext = c.ErrorContext
+                    Return orc
+                End If
 
                 sb = New StringBuilder
                 sb.AppendLine("CREATE INDEX " & sTmp & "_PayScale On " & sTmp & " (PayScale)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                c = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If c.Success = False Then
+                    orc.Success = False
+                    orc.ErrorContext = c.ErrorContext
+                    Return orc
+                End If
 
                 If VerNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sTmp & "'," & lCurrentVersionNo & ")")
+                    c = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sTmp & "'," & lCurrentVersionNo & ")")
+                    If c.Success = False Then
+                        orc.Success = False
+                        orc.ErrorContext = c.ErrorContext
+                        Return orc
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & lCurrentVersionNo & " where TableName = '" & sTmp & "'")
+                    c = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & lCurrentVersionNo & " where TableName = '" & sTmp & "'")
+                    If c.Success = False Then
+                        orc.Success = False
+                        orc.ErrorContext = c.ErrorContext
+                        Return orc
+                    End If
                 End If
                 orc.ReplyObject = False
             End If
@@ -304,7 +324,7 @@ Public Class PayScalePointProxy
                             lUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             lUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            lUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                            lUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
 
                         Await lUpdateCommand.ExecuteNonQueryAsync()
@@ -338,7 +358,7 @@ Public Class PayScalePointProxy
                             lInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
                             lInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            lInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            lInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             lInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await lInsertCommand.ExecuteNonQueryAsync()
