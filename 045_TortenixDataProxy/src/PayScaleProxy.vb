@@ -53,11 +53,26 @@ Public Class PayScaleProxy
                 sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                Dim cr As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not cr.Success Then
+                    d.Success = False
+                    d.ErrorContext = cr.ErrorContext
+                    Return d
+                End If
                 If dr.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tbl & "'," & ver & ")")
+                    cr = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tbl & "'," & ver & ")")
+                    If Not cr.Success Then
+                        d.Success = False
+                        d.ErrorContext = cr.ErrorContext
+                        Return d
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & ver & " where TableName = '" & tbl & "'")
+                    cr = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & ver & " where TableName = '" & tbl & "'")
+                    If Not cr.Success Then
+                        d.Success = False
+                        d.ErrorContext = cr.ErrorContext
+                        Return d
+                    End If
                 End If
 
                 d.ReplyObject = False
@@ -181,7 +196,7 @@ Public Class PayScaleProxy
                                 cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                             Else
                                 cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
-                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{model.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                             End If
                             Await cmdUpdate.ExecuteNonQueryAsync
                         Catch ex As Exception
@@ -202,7 +217,7 @@ Public Class PayScaleProxy
                                 cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                             Else
-                                cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                                 cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{model.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                             End If
                             Await cmdInsert.ExecuteNonQueryAsync
