@@ -55,7 +55,7 @@ Public Class PersonaProxy
                 If DropResult.Success = False Then
                     ReplyContext.Success = False
                     ReplyContext.ErrorContext = DropResult.ErrorContext
-                    Return DropResult
+                    Return ReplyContext
                 End If
             End If
 
@@ -69,12 +69,27 @@ Public Class PersonaProxy
             Builder.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             Builder.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-            LocalDatabase.ExecuteLocalSQL(Builder.ToString)
+            Dim CreateResult = LocalDatabase.ExecuteLocalSQL(Builder.ToString)
+            If CreateResult.Success = False Then
+                ReplyContext.Success = False
+                ReplyContext.ErrorContext = CreateResult.ErrorContext
+                Return ReplyContext
+            End If
 
             If ExistingVersionNoReply.ReplyObject = -1 Then
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                CreateResult = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                If CreateResult.Success = False Then
+                    ReplyContext.Success = False
+                    ReplyContext.ErrorContext = CreateResult.ErrorContext
+                    Return ReplyContext
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                CreateResult = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                If CreateResult.Success = False Then
+                    ReplyContext.Success = False
+                    ReplyContext.ErrorContext = CreateResult.ErrorContext
+                    Return ReplyContext
+                End If
             End If
             ReplyContext.ReplyObject = False
         End If
@@ -212,7 +227,7 @@ Public Class PersonaProxy
                             SqlUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             SqlUpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            SqlUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", syncPersonaModel.LastSyncDateTime)
+                            SqlUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncPersonaModel.LastSyncDateTime))
                         End If
 
                         Await SqlUpdateCmd.ExecuteNonQueryAsync
@@ -233,7 +248,7 @@ Public Class PersonaProxy
                             SqlInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             SqlInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            SqlInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            SqlInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             SqlInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncPersonaModel.LastSyncDateTime))
                         End If
 
