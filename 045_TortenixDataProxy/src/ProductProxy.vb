@@ -39,7 +39,7 @@ Public Class ProductProxy
                     If Not dropTabResult.Success Then
                         result.Success = False
                         result.ErrorContext = dropTabResult.ErrorContext
-                        Return dropTabResult
+                        Return result
                     End If
                 End If
                 Dim createSQL As New StringBuilder
@@ -50,13 +50,28 @@ Public Class ProductProxy
                 createSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 createSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 createSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(createSQL.ToString)
+                Dim createTabResult As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(createSQL.ToString)
+                If Not createTabResult.Success Then
+                    result.Success = False
+                    result.ErrorContext = createTabResult.ErrorContext
+                    Return result
+                End If
                 If ovNo.ReplyObject = -1 Then
                     'insert
-                    LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{objName}',{objVersion})")
+                    createTabResult = LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{objName}',{objVersion})")
+                    If Not createTabResult.Success Then
+                        result.Success = False
+                        result.ErrorContext = createTabResult.ErrorContext
+                        Return result
+                    End If
                 Else
                     'update
-                    LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={objVersion} where TableName = '{objName}'")
+                    createTabResult = LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={objVersion} where TableName = '{objName}'")
+                    If Not createTabResult.Success Then
+                        result.Success = False
+                        result.ErrorContext = createTabResult.ErrorContext
+                        Return result
+                    End If
                 End If
                 result.ReplyObject = False
             End If
@@ -162,7 +177,7 @@ Public Class ProductProxy
                                 cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                             Else
                                 cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncProductModel.LastSyncDateTime)
+                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{syncProductModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                             End If
                             Await cmdUpdate.ExecuteNonQueryAsync
                         Catch ex As Exception
@@ -184,7 +199,7 @@ Public Class ProductProxy
                                 cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                             Else
-                                cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                                 cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{syncProductModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                             End If
                             Await cmdInsert.ExecuteNonQueryAsync
