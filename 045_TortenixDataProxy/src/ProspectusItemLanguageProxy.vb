@@ -39,7 +39,7 @@ Public Class ProspectusItemLanguageProxy
                     If dropContext.Success = False Then
                         RetVal.Success = False
                         RetVal.ErrorContext = dropContext.ErrorContext
-                        Return dropContext
+                        Return RetVal
                     End If
                 End If
 
@@ -55,20 +55,45 @@ Public Class ProspectusItemLanguageProxy
                 CreateQuery.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 CreateQuery.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 CreateQuery.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(CreateQuery.ToString)
+                Dim createContext = LocalDatabase.ExecuteLocalSQL(CreateQuery.ToString)
+                If createContext.Success = False Then
+                    RetVal.Success = False
+                    RetVal.ErrorContext = createContext.ErrorContext
+                    Return RetVal
+                End If
 
                 CreateQuery = New Text.StringBuilder
                 CreateQuery.AppendLine("CREATE INDEX " & TableName & "_ProspectusItem On " & TableName & " (ProspectusItem)")
-                LocalDatabase.ExecuteLocalSQL(CreateQuery.ToString)
+                createContext = LocalDatabase.ExecuteLocalSQL(CreateQuery.ToString)
+                If createContext.Success = False Then
+                    RetVal.Success = False
+                    RetVal.ErrorContext = createContext.ErrorContext
+                    Return RetVal
+                End If
 
                 CreateQuery = New Text.StringBuilder
                 CreateQuery.AppendLine("CREATE INDEX " & TableName & "_Language On " & TableName & " (Language)")
-                LocalDatabase.ExecuteLocalSQL(CreateQuery.ToString)
+                createContext = LocalDatabase.ExecuteLocalSQL(CreateQuery.ToString)
+                If createContext.Success = False Then
+                    RetVal.Success = False
+                    RetVal.ErrorContext = createContext.ErrorContext
+                    Return RetVal
+                End If
 
                 If versionno.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                    createContext = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                    If createContext.Success = False Then
+                        RetVal.Success = False
+                        RetVal.ErrorContext = createContext.ErrorContext
+                        Return RetVal
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                    createContext = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                    If createContext.Success = False Then
+                        RetVal.Success = False
+                        RetVal.ErrorContext = createContext.ErrorContext
+                        Return RetVal
+                    End If
                 End If
 
                 RetVal.ReplyObject = False
@@ -233,7 +258,7 @@ Public Class ProspectusItemLanguageProxy
                             updateRowSql.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             updateRowSql.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            updateRowSql.Parameters.AddWithValue("@LastSyncDateTime", ProspectusItemLanguageModel.LastSyncDateTime)
+                            updateRowSql.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", ProspectusItemLanguageModel.LastSyncDateTime))
                         End If
                         Await updateRowSql.ExecuteNonQueryAsync
 
@@ -258,7 +283,7 @@ Public Class ProspectusItemLanguageProxy
                             saveSQL.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             saveSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            saveSQL.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            saveSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             saveSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", ProspectusItemLanguageModel.LastSyncDateTime))
                         End If
                         Await saveSQL.ExecuteNonQueryAsync
