@@ -60,7 +60,7 @@ Public Class ProspectusItemProxy
                         ReturnObject.ErrorContext = DropCheck.ErrorContext
                         ' Returns before the create, so a failed drop leaves the old table and
                         ' its version row as they were.
-                        Return DropCheck
+                        Return ReturnObject
                     End If
                 End If
                 Dim CreateSQL As New StringBuilder
@@ -85,28 +85,63 @@ Public Class ProspectusItemProxy
                 ' write that matched the server.
                 CreateSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 CreateSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(CreateSQL.ToString)
+                Dim CreateCheck = LocalDatabase.ExecuteLocalSQL(CreateSQL.ToString)
+                If Not CreateCheck.Success Then
+                    ReturnObject.Success = False
+                    ReturnObject.ErrorContext = CreateCheck.ErrorContext
+                    Return ReturnObject
+                End If
                 CreateSQL = New StringBuilder
                 ' These indexes back the TeacherID, Prospectus and form lookups further down,
                 ' one per lookup column.
                 CreateSQL.AppendLine("CREATE INDEX " + tblName + "_TeacherID On " + tblName + " (TeacherID)")
-                LocalDatabase.ExecuteLocalSQL(CreateSQL.ToString)
+                CreateCheck = LocalDatabase.ExecuteLocalSQL(CreateSQL.ToString)
+                If Not CreateCheck.Success Then
+                    ReturnObject.Success = False
+                    ReturnObject.ErrorContext = CreateCheck.ErrorContext
+                    Return ReturnObject
+                End If
                 CreateSQL = New StringBuilder
                 CreateSQL.AppendLine("CREATE INDEX " + tblName + "_Prospectus On " + tblName + " (Prospectus)")
-                LocalDatabase.ExecuteLocalSQL(CreateSQL.ToString)
+                CreateCheck = LocalDatabase.ExecuteLocalSQL(CreateSQL.ToString)
+                If Not CreateCheck.Success Then
+                    ReturnObject.Success = False
+                    ReturnObject.ErrorContext = CreateCheck.ErrorContext
+                    Return ReturnObject
+                End If
                 CreateSQL = New StringBuilder
                 CreateSQL.AppendLine("CREATE INDEX " + tblName + "_AdditionalInformationForm On " + tblName + " (AdditionalInformationForm)")
-                LocalDatabase.ExecuteLocalSQL(CreateSQL.ToString)
+                CreateCheck = LocalDatabase.ExecuteLocalSQL(CreateSQL.ToString)
+                If Not CreateCheck.Success Then
+                    ReturnObject.Success = False
+                    ReturnObject.ErrorContext = CreateCheck.ErrorContext
+                    Return ReturnObject
+                End If
                 CreateSQL = New StringBuilder
                 CreateSQL.AppendLine("CREATE INDEX " + tblName + "_InstrumentInformationForm On " + tblName + " (InstrumentInformationForm)")
-                LocalDatabase.ExecuteLocalSQL(CreateSQL.ToString)
+                CreateCheck = LocalDatabase.ExecuteLocalSQL(CreateSQL.ToString)
+                If Not CreateCheck.Success Then
+                    ReturnObject.Success = False
+                    ReturnObject.ErrorContext = CreateCheck.ErrorContext
+                    Return ReturnObject
+                End If
                 ' A version of -1 means tblSyncTables has no row for this table yet, so one is
                 ' inserted. Otherwise the existing row is updated. Without this step the next
                 ' run would see the old version and rebuild again.
                 If ValidVersionCheck.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" + tblName + "'," + ValidVersionNo.ToString + ")")
+                    CreateCheck = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" + tblName + "'," + ValidVersionNo.ToString + ")")
+                    If Not CreateCheck.Success Then
+                        ReturnObject.Success = False
+                        ReturnObject.ErrorContext = CreateCheck.ErrorContext
+                        Return ReturnObject
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" + ValidVersionNo.ToString + " where TableName = '" + tblName + "'")
+                    CreateCheck = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" + ValidVersionNo.ToString + " where TableName = '" + tblName + "'")
+                    If Not CreateCheck.Success Then
+                        ReturnObject.Success = False
+                        ReturnObject.ErrorContext = CreateCheck.ErrorContext
+                        Return ReturnObject
+                    End If
                 End If
                 ReturnObject.ReplyObject = False
             End If
@@ -319,7 +354,7 @@ Public Class ProspectusItemProxy
                             UpdateSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             ' Keeps the model's own LastSyncDateTime, so a locally modified
                             ' row still shows when it last matched the server.
-                            UpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", sProspectusItemModel.LastSyncDateTime)
+                            UpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", sProspectusItemModel.LastSyncDateTime))
                         End If
                         Try
                             Await UpdateSQL.ExecuteNonQueryAsync
@@ -346,7 +381,7 @@ Public Class ProspectusItemProxy
                             InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", sProspectusItemModel.LastSyncDateTime))
                         End If
                         Try
