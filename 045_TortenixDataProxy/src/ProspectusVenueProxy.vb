@@ -21,9 +21,9 @@ Public Class ProspectusVenueProxy
 #Region "LocalDatabase"
     ''' <summary>
     ''' Returns True when the table already existed at CurrentVersionNo, and False when it was just
-    ''' created or rebuilt. Success is False only when the version read, the existence check or the
-    ''' drop fails. The Boolean is passed on to GetToSyncAsync, so keep its meaning if this method
-    ''' changes.
+    ''' created or rebuilt. Success is False only when the version read, the existence check, the
+    ''' drop or a create statement fails. The Boolean is passed on to GetToSyncAsync, so keep its
+    ''' meaning if this method changes.
     ''' </summary>
     Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As ServerObjectReplyContext(Of Boolean)
         Dim ReplyObject = New ServerObjectReplyContext(Of Boolean) With {
@@ -68,7 +68,7 @@ Public Class ProspectusVenueProxy
                     If DropReply.Success = False Then
                         ReplyObject.Success = False
                         ReplyObject.ErrorContext = DropReply.ErrorContext
-                        Return DropReply
+                        Return ReplyObject
                     End If
                 End If
 
@@ -85,25 +85,50 @@ Public Class ProspectusVenueProxy
                 tSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 tSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 tSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(tSQL.ToString)
+                Dim CreateReply = LocalDatabase.ExecuteLocalSQL(tSQL.ToString)
+                If CreateReply.Success = False Then
+                    ReplyObject.Success = False
+                    ReplyObject.ErrorContext = CreateReply.ErrorContext
+                    Return ReplyObject
+                End If
 
                 tSQL = New StringBuilder()
                 ' Supports ProspectusVenueLookupByVenueIDAsync.
                 tSQL.AppendLine("CREATE INDEX " & ObjName & "_VenueID On " & ObjName & " (VenueID)")
-                LocalDatabase.ExecuteLocalSQL(tSQL.ToString)
+                CreateReply = LocalDatabase.ExecuteLocalSQL(tSQL.ToString)
+                If CreateReply.Success = False Then
+                    ReplyObject.Success = False
+                    ReplyObject.ErrorContext = CreateReply.ErrorContext
+                    Return ReplyObject
+                End If
 
                 tSQL = New StringBuilder()
                 ' Supports ProspectusVenueLookupByProspectusAsync and the default sort by
                 ' Prospectus.
                 tSQL.AppendLine("CREATE INDEX " & ObjName & "_Prospectus On " & ObjName & " (Prospectus)")
-                LocalDatabase.ExecuteLocalSQL(tSQL.ToString)
+                CreateReply = LocalDatabase.ExecuteLocalSQL(tSQL.ToString)
+                If CreateReply.Success = False Then
+                    ReplyObject.Success = False
+                    ReplyObject.ErrorContext = CreateReply.ErrorContext
+                    Return ReplyObject
+                End If
 
                 ' -1 means tblSyncTables has no row for this table yet, so the row is inserted
                 ' instead of updated.
                 If LocalVersionNo = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ObjName & "'," & CurrentVersionNo & ")")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ObjName & "'," & CurrentVersionNo & ")")
+                    If CreateReply.Success = False Then
+                        ReplyObject.Success = False
+                        ReplyObject.ErrorContext = CreateReply.ErrorContext
+                        Return ReplyObject
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersionNo & " where TableName = '" & ObjName & "'")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersionNo & " where TableName = '" & ObjName & "'")
+                    If CreateReply.Success = False Then
+                        ReplyObject.Success = False
+                        ReplyObject.ErrorContext = CreateReply.ErrorContext
+                        Return ReplyObject
+                    End If
                 End If
 
                 ' Tells callers the table is freshly built and empty.
@@ -339,7 +364,7 @@ Public Class ProspectusVenueProxy
                             cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
 
                         Await cmdUpdate.ExecuteNonQueryAsync()
@@ -363,7 +388,7 @@ Public Class ProspectusVenueProxy
                             cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
 
