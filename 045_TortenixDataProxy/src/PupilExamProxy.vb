@@ -36,7 +36,7 @@ Public Class PupilExamProxy
           If Not DropTable.Success Then
             Rtn.Success = False
             Rtn.ErrorContext = DropTable.ErrorContext
-            Return DropTable
+            Return Rtn
           End If
         End If
         Dim NewTableScript As New System.Text.StringBuilder
@@ -65,23 +65,53 @@ Public Class PupilExamProxy
         NewTableScript.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         NewTableScript.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         NewTableScript.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        LocalDatabase.ExecuteLocalSQL(NewTableScript.ToString)
+        Dim CreateTable As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(NewTableScript.ToString)
+        If Not CreateTable.Success Then
+          Rtn.Success = False
+          Rtn.ErrorContext = CreateTable.ErrorContext
+          Return Rtn
+        End If
         NewTableScript = New System.Text.StringBuilder
         ' These indexes back the PupilID, ExamBoard and TeacherID lookups below.
         NewTableScript.AppendLine("CREATE INDEX " & TableName & "_PupilID On " & TableName & " (PupilID)")
-        LocalDatabase.ExecuteLocalSQL(NewTableScript.ToString)
+        CreateTable = LocalDatabase.ExecuteLocalSQL(NewTableScript.ToString)
+        If Not CreateTable.Success Then
+          Rtn.Success = False
+          Rtn.ErrorContext = CreateTable.ErrorContext
+          Return Rtn
+        End If
         NewTableScript = New System.Text.StringBuilder
         NewTableScript.AppendLine("CREATE INDEX " & TableName & "_ExamBoard On " & TableName & " (ExamBoard)")
-        LocalDatabase.ExecuteLocalSQL(NewTableScript.ToString)
+        CreateTable = LocalDatabase.ExecuteLocalSQL(NewTableScript.ToString)
+        If Not CreateTable.Success Then
+          Rtn.Success = False
+          Rtn.ErrorContext = CreateTable.ErrorContext
+          Return Rtn
+        End If
         NewTableScript = New System.Text.StringBuilder
         NewTableScript.AppendLine("CREATE INDEX " & TableName & "_TeacherID On " & TableName & " (TeacherID)")
-        LocalDatabase.ExecuteLocalSQL(NewTableScript.ToString)
+        CreateTable = LocalDatabase.ExecuteLocalSQL(NewTableScript.ToString)
+        If Not CreateTable.Success Then
+          Rtn.Success = False
+          Rtn.ErrorContext = CreateTable.ErrorContext
+          Return Rtn
+        End If
         ' A version of -1 is treated as having no row in tblSyncTables for this table, so one is
         ' inserted. Any other value updates the existing row.
         If LocalVersionNo.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & ValidatedVersionNo & ")")
+          CreateTable = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & ValidatedVersionNo & ")")
+          If Not CreateTable.Success Then
+            Rtn.Success = False
+            Rtn.ErrorContext = CreateTable.ErrorContext
+            Return Rtn
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & ValidatedVersionNo & " where TableName = '" & TableName & "'")
+          CreateTable = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & ValidatedVersionNo & " where TableName = '" & TableName & "'")
+          If Not CreateTable.Success Then
+            Rtn.Success = False
+            Rtn.ErrorContext = CreateTable.ErrorContext
+            Return Rtn
+          End If
         End If
         ' False tells callers the table has just been created and is empty.
         Rtn.ReplyObject = False
@@ -296,7 +326,7 @@ Public Class PupilExamProxy
               SyncUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime",String.Format("{0:yyyy-MM-dd HH:mm}",Date.Now))
             Else
               SyncUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime",String.Format("{0:yyyy-MM-dd HH:mm}",Date.Now))
-              SyncUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime",SyncRecord.LastSyncDateTime)
+              SyncUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime",String.Format("{0:yyyy-MM-dd HH:mm}", SyncRecord.LastSyncDateTime))
             End If
             Await SyncUpdateCommand.ExecuteNonQueryAsync
           Catch ex As Exception
@@ -330,7 +360,7 @@ Public Class PupilExamProxy
               SyncInsertCommand.Parameters.AddWithValue("@ModifiedDateTime",DBNull.Value)
               SyncInsertCommand.Parameters.AddWithValue("@LastSyncDateTime",String.Format("{0:yyyy-MM-dd HH:mm}",Date.Now))
             Else
-              SyncInsertCommand.Parameters.AddWithValue("@ModifiedDateTime",Date.Now)
+              SyncInsertCommand.Parameters.AddWithValue("@ModifiedDateTime",String.Format("{0:yyyy-MM-dd HH:mm}",Date.Now))
               SyncInsertCommand.Parameters.AddWithValue("@LastSyncDateTime",String.Format("{0:yyyy-MM-dd HH:mm}",SyncRecord.LastSyncDateTime))
             End If
             Await SyncInsertCommand.ExecuteNonQueryAsync
