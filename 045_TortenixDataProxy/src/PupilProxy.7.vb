@@ -139,7 +139,7 @@ Partial Public Class PupilProxy
                             UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             UpdateCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", Pupil.LastSyncDateTime)
+                            UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Pupil.LastSyncDateTime))
                         End If
 
                         Await UpdateCMD.ExecuteNonQueryAsync()
@@ -196,10 +196,7 @@ Partial Public Class PupilProxy
                             InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            ' In this branch the insert binds DateTime.Now as a DateTime value
-                            ' rather than the minute-precision text used on the update path. Its
-                            ' stored form is left to the provider.
-                            InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             ' LastSyncDateTime from the model is formatted to minute text here,
                             ' while the update path binds it unformatted.
                             InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Pupil.LastSyncDateTime))
