@@ -62,7 +62,7 @@ Public Class QnADocumentProxy
                 If Not dropReplyContext.Success Then
                     retVal.Success = False
                     retVal.ErrorContext = dropReplyContext.ErrorContext
-                    Return dropReplyContext
+                    Return retVal
                 End If
             End If
 
@@ -79,14 +79,29 @@ Public Class QnADocumentProxy
             VersionSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
             VersionSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             VersionSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-            LocalDatabase.ExecuteLocalSQL(VersionSQL.ToString)
+            Dim createReplyContext = LocalDatabase.ExecuteLocalSQL(VersionSQL.ToString)
+            If Not createReplyContext.Success Then
+                retVal.Success = False
+                retVal.ErrorContext = createReplyContext.ErrorContext
+                Return retVal
+            End If
 
             ' A version of -1 is taken to mean tblSyncTables has no row for this table yet, so
             ' one is inserted instead of updated.
             If LocalVersionNumber.ReplyObject = -1 Then
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalObjectName & "'," & CurrentVersionNumber & ")")
+                createReplyContext = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalObjectName & "'," & CurrentVersionNumber & ")")
+                If Not createReplyContext.Success Then
+                    retVal.Success = False
+                    retVal.ErrorContext = createReplyContext.ErrorContext
+                    Return retVal
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersionNumber & " where TableName = '" & LocalObjectName & "'")
+                createReplyContext = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersionNumber & " where TableName = '" & LocalObjectName & "'")
+                If Not createReplyContext.Success Then
+                    retVal.Success = False
+                    retVal.ErrorContext = createReplyContext.ErrorContext
+                    Return retVal
+                End If
             End If
             retVal.ReplyObject = False
         End If
@@ -256,7 +271,7 @@ Public Class QnADocumentProxy
                             dbUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
                         Else
                             dbUpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
-                            dbUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", syncQnADocumentModel.LastSyncDateTime)
+                            dbUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncQnADocumentModel.LastSyncDateTime))
                         End If
 
                         Await dbUpdateCmd.ExecuteNonQueryAsync
@@ -284,7 +299,7 @@ Public Class QnADocumentProxy
                             dbInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             dbInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
                         Else
-                            dbInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", System.DateTime.Now)
+                            dbInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
                             dbInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncQnADocumentModel.LastSyncDateTime))
                         End If
 
