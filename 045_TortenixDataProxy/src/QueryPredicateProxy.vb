@@ -41,7 +41,7 @@ Public Class QueryPredicateProxy
                     If Not droptable.Success Then
                         results.Success = False
                         results.ErrorContext = droptable.ErrorContext
-                        Return droptable
+                        Return results
                     End If
                 End If
 
@@ -55,17 +55,37 @@ Public Class QueryPredicateProxy
                 sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim createtable = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not createtable.Success Then
+                    results.Success = False
+                    results.ErrorContext = createtable.ErrorContext
+                    Return results
+                End If
                 'Index by QueryID
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & TableName & "_QueryID On " & TableName & " (QueryID)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                createtable = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not createtable.Success Then
+                    results.Success = False
+                    results.ErrorContext = createtable.ErrorContext
+                    Return results
+                End If
                 If AvailableVersion.ReplyObject = -1 Then
                     'This is a new table need to create a record in tblSyncTables.
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & TableVersion.ToString & ")")
+                    createtable = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & TableVersion.ToString & ")")
+                    If Not createtable.Success Then
+                        results.Success = False
+                        results.ErrorContext = createtable.ErrorContext
+                        Return results
+                    End If
                 Else
                     'We only need to update the version number to our current verion in tblSyncTables.
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVersion.ToString & " where TableName = '" & TableName & "'")
+                    createtable = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVersion.ToString & " where TableName = '" & TableName & "'")
+                    If Not createtable.Success Then
+                        results.Success = False
+                        results.ErrorContext = createtable.ErrorContext
+                        Return results
+                    End If
                 End If
                 results.ReplyObject = False
             End If
@@ -186,7 +206,7 @@ Public Class QueryPredicateProxy
                         sqlupdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                     Else
                         sqlupdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                        sqlupdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                        sqlupdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                     End If
                     Try
                         Await sqlupdate.ExecuteNonQueryAsync
@@ -207,7 +227,7 @@ Public Class QueryPredicateProxy
                         sqlinsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         sqlinsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                     Else
-                        sqlinsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                        sqlinsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         sqlinsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                     End If
                     Try
