@@ -33,7 +33,7 @@ Public Class QueryProxy
                     If Not objCmdReply.Success Then
                         objReply.Success = False
                         objReply.ErrorContext = objCmdReply.ErrorContext
-                        Return objCmdReply
+                        Return objReply
                     End If
                 End If
                 Dim sBuild As New Text.StringBuilder
@@ -47,11 +47,26 @@ Public Class QueryProxy
                 sBuild.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sBuild.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sBuild.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sBuild.ToString)
+                Dim objCreateReply = LocalDatabase.ExecuteLocalSQL(sBuild.ToString)
+                If Not objCreateReply.Success Then
+                    objReply.Success = False
+                    objReply.ErrorContext = objCreateReply.ErrorContext
+                    Return objReply
+                End If
                 If objVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & strLTable & "',1)")
+                    objCreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & strLTable & "',1)")
+                    If Not objCreateReply.Success Then
+                        objReply.Success = False
+                        objReply.ErrorContext = objCreateReply.ErrorContext
+                        Return objReply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & strLTable & "'")
+                    objCreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & strLTable & "'")
+                    If Not objCreateReply.Success Then
+                        objReply.Success = False
+                        objReply.ErrorContext = objCreateReply.ErrorContext
+                        Return objReply
+                    End If
                 End If
                 objReply.ReplyObject = False
             End If
@@ -199,7 +214,7 @@ Public Class QueryProxy
                             updCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             updCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            updCmd.Parameters.AddWithValue("@LastSyncDateTime", Item.LastSyncDateTime)
+                            updCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Item.LastSyncDateTime))
                         End If
                         Await updCmd.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -221,7 +236,7 @@ Public Class QueryProxy
                             insCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             insCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            insCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            insCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             insCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Item.LastSyncDateTime))
                         End If
                         Await insCmd.ExecuteNonQueryAsync
