@@ -56,7 +56,7 @@ Public Class RelationshipTypeProxy
                     If Not ExecuteRC.Success Then
                         RC.Success = False
                         RC.ErrorContext = ExecuteRC.ErrorContext
-                        Return ExecuteRC
+                        Return RC
                     End If
                 End If
 
@@ -77,13 +77,28 @@ Public Class RelationshipTypeProxy
                 Script.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 Script.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 Script.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(Script.ToString)
+                Dim CreateRC = LocalDatabase.ExecuteLocalSQL(Script.ToString)
+                If Not CreateRC.Success Then
+                    RC.Success = False
+                    RC.ErrorContext = CreateRC.ErrorContext
+                    Return RC
+                End If
                 ' A version of -1 is treated as having no tblSyncTables row yet, so a row is
                 ' inserted. Any other value updates the existing row in place.
                 If TableVersionRC.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & RequiredRevision.ToString & ")")
+                    CreateRC = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & RequiredRevision.ToString & ")")
+                    If Not CreateRC.Success Then
+                        RC.Success = False
+                        RC.ErrorContext = CreateRC.ErrorContext
+                        Return RC
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & RequiredRevision.ToString & " where TableName = '" & TableName & "'")
+                    CreateRC = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & RequiredRevision.ToString & " where TableName = '" & TableName & "'")
+                    If Not CreateRC.Success Then
+                        RC.Success = False
+                        RC.ErrorContext = CreateRC.ErrorContext
+                        Return RC
+                    End If
                 End If
                 ' False tells callers the table was just created or rebuilt and is empty. True
                 ' means it was already at the required revision.
@@ -250,7 +265,7 @@ Public Class RelationshipTypeProxy
                         InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                     Else
-                        InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                        InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncRelationshipTypeModel.LastSyncDateTime))
                     End If
                     Try
