@@ -42,7 +42,7 @@ Public Class RemissionProxy
           If Not DropTableReply.Success Then
             crc.Success = False
             crc.ErrorContext = DropTableReply.ErrorContext
-            Return DropTableReply
+            Return crc
           End If
         End If
 
@@ -56,12 +56,27 @@ Public Class RemissionProxy
         CreateSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         CreateSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         CreateSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        LocalDatabase.ExecuteLocalSQL(CreateSQL.ToString)
+        Dim CreateTableReply = LocalDatabase.ExecuteLocalSQL(CreateSQL.ToString)
+        If Not CreateTableReply.Success Then
+          crc.Success = False
+          crc.ErrorContext = CreateTableReply.ErrorContext
+          Return crc
+        End If
         If LocalVersionNoResult.ReplyObject = -1 Then
 
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & localTableName & "',3)")
+          CreateTableReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & localTableName & "',3)")
+          If Not CreateTableReply.Success Then
+            crc.Success = False
+            crc.ErrorContext = CreateTableReply.ErrorContext
+            Return crc
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=3 where TableName = '" & localTableName & "'")
+          CreateTableReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=3 where TableName = '" & localTableName & "'")
+          If Not CreateTableReply.Success Then
+            crc.Success = False
+            crc.ErrorContext = CreateTableReply.ErrorContext
+            Return crc
+          End If
 
         End If
         crc.ReplyObject = False
@@ -178,7 +193,7 @@ Public Function LookupSQL(Optional ByVal UseMasterDatabase As Boolean = False) A
               lucmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
             Else
               lucmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-              lucmd.Parameters.AddWithValue("@LastSyncDateTime", Remission.LastSyncDateTime)
+              lucmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Remission.LastSyncDateTime))
             End If
             Await lucmd.ExecuteNonQueryAsync()
           Catch ex As Exception
@@ -200,7 +215,7 @@ Public Function LookupSQL(Optional ByVal UseMasterDatabase As Boolean = False) A
               linscmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
               linscmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
             Else
-              linscmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+              linscmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
               linscmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Remission.LastSyncDateTime))
             End If
             Await linscmd.ExecuteNonQueryAsync()
