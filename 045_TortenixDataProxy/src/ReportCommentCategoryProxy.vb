@@ -48,7 +48,7 @@ Public Class ReportCommentCategoryProxy
                     If Not ExecuteReply.Success Then
                         RC.Success = False
                         RC.ErrorContext = ExecuteReply.ErrorContext
-                        Return ExecuteReply
+                        Return RC
                     End If
                 End If
 
@@ -61,14 +61,29 @@ Public Class ReportCommentCategoryProxy
                 SB.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 SB.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(SB.ToString)
+                Dim CreateReply = LocalDatabase.ExecuteLocalSQL(SB.ToString)
+                If Not CreateReply.Success Then
+                    RC.Success = False
+                    RC.ErrorContext = CreateReply.ErrorContext
+                    Return RC
+                End If
 
                 ' A version of -1 is taken to mean that tblSyncTables has no row for this table
                 ' yet, so a row is inserted. Any other value updates the existing row.
                 If VersionReply.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentTableVersionNo & ")")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentTableVersionNo & ")")
+                    If Not CreateReply.Success Then
+                        RC.Success = False
+                        RC.ErrorContext = CreateReply.ErrorContext
+                        Return RC
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentTableVersionNo & " where TableName = '" & TableName & "'")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentTableVersionNo & " where TableName = '" & TableName & "'")
+                    If Not CreateReply.Success Then
+                        RC.Success = False
+                        RC.ErrorContext = CreateReply.ErrorContext
+                        Return RC
+                    End If
                 End If
                 ' The table and its version row have just been written, so the caller is told the
                 ' table starts empty.
@@ -229,7 +244,7 @@ Public Class ReportCommentCategoryProxy
                             UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             UpdateCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", syncReportCommentCategoryModel.LastSyncDateTime)
+                            UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncReportCommentCategoryModel.LastSyncDateTime))
                         End If
 
                         Await UpdateCMD.ExecuteNonQueryAsync
@@ -251,7 +266,7 @@ Public Class ReportCommentCategoryProxy
                             NewCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             NewCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            NewCMD.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            NewCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             NewCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncReportCommentCategoryModel.LastSyncDateTime))
                         End If
                         Await NewCMD.ExecuteNonQueryAsync
