@@ -65,17 +65,37 @@ Public Class ReportCommentProxy
             sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
             sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            Dim CreateTableReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If Not CreateTableReply.Success Then
+                ThisServerReply.Success = False
+                ThisServerReply.ErrorContext = CreateTableReply.ErrorContext
+                Return ThisServerReply
+            End If
             'Create foregin key indexes
             sb = New Text.StringBuilder
             sb.AppendLine("CREATE INDEX " & TableName & "_ReportCommentCategory On " & TableName & " (ReportCommentCategory)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            CreateTableReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If Not CreateTableReply.Success Then
+                ThisServerReply.Success = False
+                ThisServerReply.ErrorContext = CreateTableReply.ErrorContext
+                Return ThisServerReply
+            End If
             ' A version of -1 leads to inserting a new tblSyncTables row. Any other value updates
             ' the existing row. The inserted version must match TableVersionNo.
             If LocalVersionNo.ReplyObject = -1 Then
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                CreateTableReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                If Not CreateTableReply.Success Then
+                    ThisServerReply.Success = False
+                    ThisServerReply.ErrorContext = CreateTableReply.ErrorContext
+                    Return ThisServerReply
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVersionNo & " where TableName = '" & TableName & "'")
+                CreateTableReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVersionNo & " where TableName = '" & TableName & "'")
+                If Not CreateTableReply.Success Then
+                    ThisServerReply.Success = False
+                    ThisServerReply.ErrorContext = CreateTableReply.ErrorContext
+                    Return ThisServerReply
+                End If
             End If
             ' Callers pass this value on to GetToSyncAsync, where False means the local data was
             ' lost.
@@ -214,7 +234,7 @@ Public Class ReportCommentProxy
             UpdateDataCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now()))
           Else
             UpdateDataCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now())) 'This has to be dateModified. This gets called if the record is new on the device and needs to be added to the server.
-            UpdateDataCommand.Parameters.AddWithValue("@LastSyncDateTime", ReportComment.LastSyncDateTime)
+            UpdateDataCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", ReportComment.LastSyncDateTime))
           End If
           Await UpdateDataCommand.ExecuteNonQueryAsync
         Else
@@ -228,7 +248,7 @@ Public Class ReportCommentProxy
             InsertDataCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
             InsertDataCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now())) 'Set the Sync time to ensure that the record is pulled back down on the next sync.
           Else
-            InsertDataCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+            InsertDataCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now()))
             InsertDataCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", ReportComment.LastSyncDateTime))
           End If
           Await InsertDataCommand.ExecuteNonQueryAsync
