@@ -40,7 +40,7 @@ Public Class ReportDisciplineCommentProxy
                     If dctx.Success = False Then
                         ctx.Success = False
                         ctx.ErrorContext = dctx.ErrorContext
-                        Return dctx
+                        Return ctx
                     End If
                 End If
 
@@ -54,21 +54,46 @@ Public Class ReportDisciplineCommentProxy
                 sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim cctx = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If cctx.Success = False Then
+                    ctx.Success = False
+                    ctx.ErrorContext = cctx.ErrorContext
+                    Return ctx
+                End If
 
                 sb = New StringBuilder
                 sb.AppendLine("CREATE INDEX " & ModelTypeName & "_ReportComment On " & ModelTypeName & " (ReportComment)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                cctx = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If cctx.Success = False Then
+                    ctx.Success = False
+                    ctx.ErrorContext = cctx.ErrorContext
+                    Return ctx
+                End If
 
                 sb = New StringBuilder
                 sb.AppendLine("CREATE INDEX " & ModelTypeName & "_ReportDiscipline On " & ModelTypeName & " (ReportDiscipline)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                cctx = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If cctx.Success = False Then
+                    ctx.Success = False
+                    ctx.ErrorContext = cctx.ErrorContext
+                    Return ctx
+                End If
 
                 ' Note the fact we have updated the table
                 If vctx.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ModelTypeName & "',1)")
+                    cctx = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ModelTypeName & "',1)")
+                    If cctx.Success = False Then
+                        ctx.Success = False
+                        ctx.ErrorContext = cctx.ErrorContext
+                        Return ctx
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & ModelTypeName & "'")
+                    cctx = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & ModelTypeName & "'")
+                    If cctx.Success = False Then
+                        ctx.Success = False
+                        ctx.ErrorContext = cctx.ErrorContext
+                        Return ctx
+                    End If
                 End If
 
                 ctx.ReplyObject = False
@@ -238,7 +263,7 @@ Public Class ReportDisciplineCommentProxy
                             updatecmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         Else
                             updatecmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-                            updatecmd.Parameters.AddWithValue("@LastSyncDateTime", mdl.LastSyncDateTime)
+                            updatecmd.Parameters.AddWithValue("@LastSyncDateTime", $"{mdl.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         Await updatecmd.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -258,7 +283,7 @@ Public Class ReportDisciplineCommentProxy
                             insertcmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             insertcmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         Else
-                            insertcmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            insertcmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                             insertcmd.Parameters.AddWithValue("@LastSyncDateTime", $"{mdl.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         Await insertcmd.ExecuteNonQueryAsync
