@@ -16,8 +16,8 @@ Public Class ReportDisciplineProxy
 
     ''' <summary>
     ''' ReplyObject is True when the table already existed at the current version. It is False
-    ''' when the table was just created and is empty. Success is False only if the version or
-    ''' existence checks or the drop fail.
+    ''' when the table was just created and is empty. Success is False if the version or
+    ''' existence checks, the drop or a create statement fail.
     ''' </summary>
     Public Function ValidateLocalTable(Optional ByVal UseMasterDatabase As Boolean = False) As ServerObjectReplyContext(Of Boolean)
         Dim SCtx = New ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
@@ -50,7 +50,7 @@ Public Class ReportDisciplineProxy
                     If SdrCtx.Success = False Then
                         SCtx.Success = False
                         SCtx.ErrorContext = SdrCtx.ErrorContext
-                        Return SdrCtx
+                        Return SCtx
                     End If
                 End If
                 'Create
@@ -68,12 +68,27 @@ Public Class ReportDisciplineProxy
                 sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim CreateCtx = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If CreateCtx.Success = False Then
+                    SCtx.Success = False
+                    SCtx.ErrorContext = CreateCtx.ErrorContext
+                    Return SCtx
+                End If
                 'Update Version ID
                 If LocalVCtx.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{tableName}',{VersionNo})")
+                    CreateCtx = LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{tableName}',{VersionNo})")
+                    If CreateCtx.Success = False Then
+                        SCtx.Success = False
+                        SCtx.ErrorContext = CreateCtx.ErrorContext
+                        Return SCtx
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={VersionNo} where TableName = '{tableName}'")
+                    CreateCtx = LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={VersionNo} where TableName = '{tableName}'")
+                    If CreateCtx.Success = False Then
+                        SCtx.Success = False
+                        SCtx.ErrorContext = CreateCtx.ErrorContext
+                        Return SCtx
+                    End If
                 End If
                 SCtx.ReplyObject = False
             End If
@@ -211,7 +226,7 @@ Public Class ReportDisciplineProxy
                             LocalUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         Else
                             LocalUpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-                            LocalUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", syncReportDisciplineModel.LastSyncDateTime)
+                            LocalUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{syncReportDisciplineModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         Await LocalUpdateCmd.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -231,7 +246,7 @@ Public Class ReportDisciplineProxy
                             LocalInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             LocalInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         Else
-                            LocalInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            LocalInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                             LocalInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{syncReportDisciplineModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         Await LocalInsertCmd.ExecuteNonQueryAsync
