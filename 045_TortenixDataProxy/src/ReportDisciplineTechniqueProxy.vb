@@ -54,7 +54,7 @@ Public Class ReportDisciplineTechniqueProxy
                     If Not localReply.Success Then
                         rtn.Success = False
                         rtn.ErrorContext = localReply.ErrorContext
-                        Return localReply
+                        Return rtn
                     End If
                 End If
 
@@ -72,22 +72,47 @@ Public Class ReportDisciplineTechniqueProxy
                 ' Null after a write with RecordInSync True; set to the write time otherwise.
                 cmd.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 cmd.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(cmd.ToString)
+                Dim createReply = LocalDatabase.ExecuteLocalSQL(cmd.ToString)
+                If Not createReply.Success Then
+                    rtn.Success = False
+                    rtn.ErrorContext = createReply.ErrorContext
+                    Return rtn
+                End If
 
                 cmd = New System.Text.StringBuilder
                 ' These indexes back the lookups by discipline and by technique.
                 cmd.AppendLine("CREATE INDEX " & TableName & "_ReportDiscipline On " & TableName & " (ReportDiscipline)")
-                LocalDatabase.ExecuteLocalSQL(cmd.ToString)
+                createReply = LocalDatabase.ExecuteLocalSQL(cmd.ToString)
+                If Not createReply.Success Then
+                    rtn.Success = False
+                    rtn.ErrorContext = createReply.ErrorContext
+                    Return rtn
+                End If
                 cmd = New System.Text.StringBuilder
                 cmd.AppendLine("CREATE INDEX " & TableName & "_ReportTechnique On " & TableName & " (ReportTechnique)")
-                LocalDatabase.ExecuteLocalSQL(cmd.ToString)
+                createReply = LocalDatabase.ExecuteLocalSQL(cmd.ToString)
+                If Not createReply.Success Then
+                    rtn.Success = False
+                    rtn.ErrorContext = createReply.ErrorContext
+                    Return rtn
+                End If
 
                 ' -1 is treated as no row for this table in tblSyncTables, so one is inserted; any
                 ' other value updates the existing row.
                 If versionRtn.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                    createReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                    If Not createReply.Success Then
+                        rtn.Success = False
+                        rtn.ErrorContext = createReply.ErrorContext
+                        Return rtn
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                    createReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                    If Not createReply.Success Then
+                        rtn.Success = False
+                        rtn.ErrorContext = createReply.ErrorContext
+                        Return rtn
+                    End If
                 End If
                 rtn.ReplyObject = False
             End If
@@ -289,7 +314,7 @@ Public Class ReportDisciplineTechniqueProxy
                                 upd.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                             Else
                                 upd.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
-                                upd.Parameters.AddWithValue("@LastSyncDateTime", mdl.LastSyncDateTime)
+                                upd.Parameters.AddWithValue("@LastSyncDateTime", $"{mdl.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                             End If
                             Await upd.ExecuteNonQueryAsync
                         Catch UpdateLocalException As Exception
@@ -310,7 +335,7 @@ Public Class ReportDisciplineTechniqueProxy
                                 ins.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 ins.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                             Else
-                                ins.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                                ins.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                                 ins.Parameters.AddWithValue("@LastSyncDateTime", $"{mdl.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                             End If
                             Await ins.ExecuteNonQueryAsync
