@@ -46,7 +46,7 @@ Public Class ReportLevelProxy
 					If Not dropret.Success Then
 						retval.Success = False
 						retval.ErrorContext = dropret.ErrorContext
-						Return dropret
+						Return retval
 					End If
 				End If
 
@@ -62,12 +62,27 @@ Public Class ReportLevelProxy
 				sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
 				sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-				LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				Dim createret = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+				If Not createret.Success Then
+					retval.Success = False
+					retval.ErrorContext = createret.ErrorContext
+					Return retval
+				End If
 
 				If localversionnumber.ReplyObject = -1 Then
-					LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+					createret = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+					If Not createret.Success Then
+						retval.Success = False
+						retval.ErrorContext = createret.ErrorContext
+						Return retval
+					End If
 				Else
-					LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+					createret = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+					If Not createret.Success Then
+						retval.Success = False
+						retval.ErrorContext = createret.ErrorContext
+						Return retval
+					End If
 				End If
 				retval.ReplyObject = False
 			End If
@@ -276,7 +291,7 @@ Public Class ReportLevelProxy
 								LocaldatabaseUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
 							Else
 								LocaldatabaseUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-								LocaldatabaseUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", reportLevelItem.LastSyncDateTime)
+								LocaldatabaseUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", reportLevelItem.LastSyncDateTime))
 							End If
 							Await LocaldatabaseUpdateCommand.ExecuteNonQueryAsync
 						Catch ex
@@ -300,7 +315,7 @@ Public Class ReportLevelProxy
 								LocaldatabaseInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
 								LocaldatabaseInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
 							Else
-								LocaldatabaseInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+								LocaldatabaseInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
 								LocaldatabaseInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", reportLevelItem.LastSyncDateTime))
 							End If
 							Await LocaldatabaseInsertCommand.ExecuteNonQueryAsync
