@@ -51,7 +51,7 @@ Public Class ReportTechniqueCategoryProxy
                     If DTRC.Success = False Then
                         ReplyContext.Success = False
                         ReplyContext.ErrorContext = DTRC.ErrorContext
-                        Return DTRC
+                        Return ReplyContext
                     End If
                 End If
 
@@ -63,16 +63,31 @@ Public Class ReportTechniqueCategoryProxy
                 SqlBuilder.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 SqlBuilder.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 SqlBuilder.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(SqlBuilder.ToString)
+                Dim CTRC = LocalDatabase.ExecuteLocalSQL(SqlBuilder.ToString)
+                If CTRC.Success = False Then
+                    ReplyContext.Success = False
+                    ReplyContext.ErrorContext = CTRC.ErrorContext
+                    Return ReplyContext
+                End If
 
                 ' The literal 1 written to tblSyncTables must match SchemaVersion. Otherwise every
                 ' validation after a restart sees a mismatch and drops the table again.
                 If (LVRC.ReplyObject = -1) Then
                     'No version Number so table did not exist before, create a new row
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" + strTableName + "',1)")
+                    CTRC = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" + strTableName + "',1)")
+                    If CTRC.Success = False Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = CTRC.ErrorContext
+                        Return ReplyContext
+                    End If
                 Else
                     'Version Number previously existed but was out of date, update the row
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" + strTableName + "'")
+                    CTRC = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" + strTableName + "'")
+                    If CTRC.Success = False Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = CTRC.ErrorContext
+                        Return ReplyContext
+                    End If
                 End If
                 ' False tells callers the table was created or rebuilt in this call and is empty.
                 ' True means it already existed at the current version.
@@ -299,7 +314,7 @@ Public Class ReportTechniqueCategoryProxy
                             UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                         Else
                             UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
-                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", nItem.LastSyncDateTime)
+                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{nItem.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
 
                         Await UpdateCommand.ExecuteNonQueryAsync
@@ -325,7 +340,7 @@ Public Class ReportTechniqueCategoryProxy
                             InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                         Else
-                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{nItem.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
 
