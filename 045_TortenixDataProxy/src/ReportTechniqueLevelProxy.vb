@@ -58,7 +58,7 @@ Public Class ReportTechniqueLevelProxy
                     If response.Success = False Then
                         serverReply.Success = False
                         serverReply.ErrorContext = response.ErrorContext
-                        Return response
+                        Return serverReply
                     End If
                 End If
 
@@ -75,23 +75,48 @@ Public Class ReportTechniqueLevelProxy
                 tblCreate.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 tblCreate.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 tblCreate.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(tblCreate.ToString())
+                Dim createResponse = LocalDatabase.ExecuteLocalSQL(tblCreate.ToString())
+                If createResponse.Success = False Then
+                    serverReply.Success = False
+                    serverReply.ErrorContext = createResponse.ErrorContext
+                    Return serverReply
+                End If
 
                 tblCreate = New StringBuilder()
                 ' These two indexes serve the lookups by ReportLevel and by ReportTechnique.
                 tblCreate.AppendLine("CREATE INDEX " + LocalTableName + "_ReportLevel On " + LocalTableName + " (ReportLevel)")
-                LocalDatabase.ExecuteLocalSQL(tblCreate.ToString())
+                createResponse = LocalDatabase.ExecuteLocalSQL(tblCreate.ToString())
+                If createResponse.Success = False Then
+                    serverReply.Success = False
+                    serverReply.ErrorContext = createResponse.ErrorContext
+                    Return serverReply
+                End If
 
                 tblCreate = New StringBuilder()
                 tblCreate.AppendLine("CREATE INDEX " + LocalTableName + "_ReportTechnique On " + LocalTableName + " (ReportTechnique)")
-                LocalDatabase.ExecuteLocalSQL(tblCreate.ToString())
+                createResponse = LocalDatabase.ExecuteLocalSQL(tblCreate.ToString())
+                If createResponse.Success = False Then
+                    serverReply.Success = False
+                    serverReply.ErrorContext = createResponse.ErrorContext
+                    Return serverReply
+                End If
 
                 ' A version of -1 means tblSyncTables has no row for this table yet, so a row is
                 ' inserted rather than updated.
                 If localVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" + LocalTableName + "'," + CurrentVersionNo.ToString() + ")")
+                    createResponse = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" + LocalTableName + "'," + CurrentVersionNo.ToString() + ")")
+                    If createResponse.Success = False Then
+                        serverReply.Success = False
+                        serverReply.ErrorContext = createResponse.ErrorContext
+                        Return serverReply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" + CurrentVersionNo.ToString() + " where TableName = '" + LocalTableName + "'")
+                    createResponse = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" + CurrentVersionNo.ToString() + " where TableName = '" + LocalTableName + "'")
+                    If createResponse.Success = False Then
+                        serverReply.Success = False
+                        serverReply.ErrorContext = createResponse.ErrorContext
+                        Return serverReply
+                    End If
                 End If
 
                 ' False tells callers the table was just created and is empty.
@@ -295,7 +320,7 @@ Public Class ReportTechniqueLevelProxy
                             SQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         Else
                             SQLUpdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-                            SQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncReportTechniqueLevelModel.LastSyncDateTime)
+                            SQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", $"{syncReportTechniqueLevelModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
                         Await SQLUpdate.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -317,7 +342,7 @@ Public Class ReportTechniqueLevelProxy
                             SQLInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             SQLInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                         Else
-                            SQLInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            SQLInsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                             SQLInsert.Parameters.AddWithValue("@LastSyncDateTime", $"{syncReportTechniqueLevelModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                         End If
 
