@@ -54,7 +54,7 @@ Public Class ReportTechniqueProxy
      If Not DropReply.Success Then
       retCtx.Success = False
       retCtx.ErrorContext = DropReply.ErrorContext
-      Return DropReply
+      Return retCtx
      End If
     End If
     'Create table
@@ -67,18 +67,38 @@ Public Class ReportTechniqueProxy
     TableSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
     TableSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
     TableSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-    LocalDatabase.ExecuteLocalSQL(TableSQL.ToString)
+    Dim CreateReply = LocalDatabase.ExecuteLocalSQL(TableSQL.ToString)
+    If Not CreateReply.Success Then
+     retCtx.Success = False
+     retCtx.ErrorContext = CreateReply.ErrorContext
+     Return retCtx
+    End If
 
     'create Index
     TableSQL = New Text.StringBuilder
     TableSQL.AppendLine("CREATE INDEX " & TableName & "_ReportTechniqueCategory On " & TableName & " (ReportTechniqueCategory)")
-    LocalDatabase.ExecuteLocalSQL(TableSQL.ToString)
+    CreateReply = LocalDatabase.ExecuteLocalSQL(TableSQL.ToString)
+    If Not CreateReply.Success Then
+     retCtx.Success = False
+     retCtx.ErrorContext = CreateReply.ErrorContext
+     Return retCtx
+    End If
 
     'update control table
     If localVersionReply.ReplyObject = -1 Then
-     LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+     CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+     If Not CreateReply.Success Then
+      retCtx.Success = False
+      retCtx.ErrorContext = CreateReply.ErrorContext
+      Return retCtx
+     End If
     Else
-     LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+     CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+     If Not CreateReply.Success Then
+      retCtx.Success = False
+      retCtx.ErrorContext = CreateReply.ErrorContext
+      Return retCtx
+     End If
     End If
     retCtx.ReplyObject = False
    End If
@@ -224,7 +244,7 @@ Public Class ReportTechniqueProxy
       UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
      Else
       UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-      UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", syncReportTechniqueModel.LastSyncDateTime)
+      UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncReportTechniqueModel.LastSyncDateTime))
      End If
      Await UpdateCommand.ExecuteNonQueryAsync()
     Else
@@ -238,7 +258,7 @@ Public Class ReportTechniqueProxy
       InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
       InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
      Else
-      InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+      InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
       InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncReportTechniqueModel.LastSyncDateTime))
      End If
      Await InsertCommand.ExecuteNonQueryAsync
