@@ -47,7 +47,7 @@ Public Class ResourceCategoryProxy
                 If drp.Success = False Then
                     ContextRet.Success = False
                     ContextRet.ErrorContext = drp.ErrorContext
-                    Return drp
+                    Return ContextRet
                 End If
             End If
 
@@ -62,15 +62,30 @@ Public Class ResourceCategoryProxy
             sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
             'Create the new table.
-            LocalDatabase.ExecuteLocalSQL(sql.ToString)
+            Dim crt = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+            If crt.Success = False Then
+                ContextRet.Success = False
+                ContextRet.ErrorContext = crt.ErrorContext
+                Return ContextRet
+            End If
 
 
             If VersionRet.ReplyObject = -1 Then
                 'The object did not exist, insert into the database
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentTableVersion & ")")
+                crt = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentTableVersion & ")")
+                If crt.Success = False Then
+                    ContextRet.Success = False
+                    ContextRet.ErrorContext = crt.ErrorContext
+                    Return ContextRet
+                End If
             Else
                 'The object was an older version, just update the version number
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentTableVersion & " where TableName = '" & TableName & "'")
+                crt = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentTableVersion & " where TableName = '" & TableName & "'")
+                If crt.Success = False Then
+                    ContextRet.Success = False
+                    ContextRet.ErrorContext = crt.ErrorContext
+                    Return ContextRet
+                End If
             End If
 
             'Return False because the table got created
@@ -195,7 +210,7 @@ Public Class ResourceCategoryProxy
                             UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Model.LastSyncDateTime))
                         End If
 
                         Await UpdateCommand.ExecuteNonQueryAsync
@@ -216,7 +231,7 @@ Public Class ResourceCategoryProxy
                             InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Model.LastSyncDateTime))
                         End If
 
