@@ -69,7 +69,7 @@ Public Class ResourceGroupProxy
                 If Not scSQL.Success Then
                     scReturn.Success = False
                     scReturn.ErrorContext = scSQL.ErrorContext
-                    Return scSQL
+                    Return scReturn
                 End If
             End If
 
@@ -90,31 +90,66 @@ Public Class ResourceGroupProxy
             sbNew.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             sbNew.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-            LocalDatabase.ExecuteLocalSQL(sbNew.ToString)
+            scSQL = LocalDatabase.ExecuteLocalSQL(sbNew.ToString)
+            If Not scSQL.Success Then
+                scReturn.Success = False
+                scReturn.ErrorContext = scSQL.ErrorContext
+                Return scReturn
+            End If
 
             sbNew = New Text.StringBuilder
             ' These four indexes support the lookup-by queries on VATCode, LedgerCode,
             ' ActivityRate and ResourceCategory.
             sbNew.AppendLine("CREATE INDEX " & sTablename & "_VATCode On " & sTablename & " (VATCode)")
-            LocalDatabase.ExecuteLocalSQL(sbNew.ToString)
+            scSQL = LocalDatabase.ExecuteLocalSQL(sbNew.ToString)
+            If Not scSQL.Success Then
+                scReturn.Success = False
+                scReturn.ErrorContext = scSQL.ErrorContext
+                Return scReturn
+            End If
 
             sbNew = New Text.StringBuilder
             sbNew.AppendLine("CREATE INDEX " & sTablename & "_LedgerCode On " & sTablename & " (LedgerCode)")
-            LocalDatabase.ExecuteLocalSQL(sbNew.ToString)
+            scSQL = LocalDatabase.ExecuteLocalSQL(sbNew.ToString)
+            If Not scSQL.Success Then
+                scReturn.Success = False
+                scReturn.ErrorContext = scSQL.ErrorContext
+                Return scReturn
+            End If
 
             sbNew = New Text.StringBuilder
             sbNew.AppendLine("CREATE INDEX " & sTablename & "_ActivityRate On " & sTablename & " (ActivityRate)")
-            LocalDatabase.ExecuteLocalSQL(sbNew.ToString)
+            scSQL = LocalDatabase.ExecuteLocalSQL(sbNew.ToString)
+            If Not scSQL.Success Then
+                scReturn.Success = False
+                scReturn.ErrorContext = scSQL.ErrorContext
+                Return scReturn
+            End If
 
             sbNew = New Text.StringBuilder
             sbNew.AppendLine("CREATE INDEX " & sTablename & "_ResourceCategory On " & sTablename & " (ResourceCategory)")
-            LocalDatabase.ExecuteLocalSQL(sbNew.ToString)
+            scSQL = LocalDatabase.ExecuteLocalSQL(sbNew.ToString)
+            If Not scSQL.Success Then
+                scReturn.Success = False
+                scReturn.ErrorContext = scSQL.ErrorContext
+                Return scReturn
+            End If
 
             If scResult.ReplyObject = -1 Then
                 ' This is the same version number as iVersionNo above.
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sTablename & "',8)")
+                scSQL = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sTablename & "',8)")
+                If Not scSQL.Success Then
+                    scReturn.Success = False
+                    scReturn.ErrorContext = scSQL.ErrorContext
+                    Return scReturn
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=8 where TableName = '" & sTablename & "'")
+                scSQL = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=8 where TableName = '" & sTablename & "'")
+                If Not scSQL.Success Then
+                    scReturn.Success = False
+                    scReturn.ErrorContext = scSQL.ErrorContext
+                    Return scReturn
+                End If
             End If
 
             ' False tells the caller the table was just created and is empty.
@@ -310,7 +345,7 @@ Public Class ResourceGroupProxy
                             SqliteCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             SqliteCommandUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            SqliteCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncResourceGroupModel.LastSyncDateTime)
+                            SqliteCommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncResourceGroupModel.LastSyncDateTime))
                         End If
 
                         Await SqliteCommandUpdate.ExecuteNonQueryAsync()
@@ -336,7 +371,7 @@ Public Class ResourceGroupProxy
                             SqliteCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             SqliteCommandInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            SqliteCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            SqliteCommandInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             SqliteCommandInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncResourceGroupModel.LastSyncDateTime))
                         End If
 
