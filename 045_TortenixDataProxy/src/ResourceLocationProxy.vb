@@ -52,7 +52,7 @@ Public Class ResourceLocationProxy
                     If objLocalReply.Success = False Then
                         objReply.Success = False
                         objReply.ErrorContext = objLocalReply.ErrorContext
-                        Return objLocalReply
+                        Return objReply
                     End If
                 End If
                 Dim strStatement As System.Text.StringBuilder = New System.Text.StringBuilder
@@ -63,13 +63,28 @@ Public Class ResourceLocationProxy
                 strStatement.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 strStatement.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 strStatement.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(strStatement.ToString)
+                objLocalReply = LocalDatabase.ExecuteLocalSQL(strStatement.ToString)
+                If objLocalReply.Success = False Then
+                    objReply.Success = False
+                    objReply.ErrorContext = objLocalReply.ErrorContext
+                    Return objReply
+                End If
                 ' A version of -1 means tblSyncTables has no row for this table yet, so a row is
                 ' inserted. Any other value updates the existing row.
                 If objVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & strTableName & "',1)")
+                    objLocalReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & strTableName & "',1)")
+                    If objLocalReply.Success = False Then
+                        objReply.Success = False
+                        objReply.ErrorContext = objLocalReply.ErrorContext
+                        Return objReply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & strTableName & "'")
+                    objLocalReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & strTableName & "'")
+                    If objLocalReply.Success = False Then
+                        objReply.Success = False
+                        objReply.ErrorContext = objLocalReply.ErrorContext
+                        Return objReply
+                    End If
                 End If
                 ' Reports that the table was freshly built. GetToSyncAsync receives this value.
                 objReply.ReplyObject = False
@@ -216,7 +231,7 @@ Public Class ResourceLocationProxy
                             sqlupdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             sqlupdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            sqlupdate.Parameters.AddWithValue("@LastSyncDateTime", syncLookup.LastSyncDateTime)
+                            sqlupdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncLookup.LastSyncDateTime))
                         End If
                         Try
                             Await sqlupdate.ExecuteNonQueryAsync()
@@ -235,7 +250,7 @@ Public Class ResourceLocationProxy
                             sqlinsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             sqlinsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            sqlinsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            sqlinsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             sqlinsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncLookup.LastSyncDateTime))
 
                         End If
