@@ -68,18 +68,38 @@ Public Class ResourceTypeProxy
             bld.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
             bld.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             bld.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-            LocalDatabase.ExecuteLocalSQL(bld.ToString)
+            Dim CreateReply = LocalDatabase.ExecuteLocalSQL(bld.ToString)
+            If CreateReply.Success = False Then
+                RVal.Success = False
+                RVal.ErrorContext = CreateReply.ErrorContext
+                Return RVal
+            End If
             'Create Indexes For the Table
             bld = New System.Text.StringBuilder
             bld.AppendLine("CREATE INDEX " & TableName & "_ResourceGroup On " & TableName & " (ResourceGroup)")
-            LocalDatabase.ExecuteLocalSQL(bld.ToString)
+            CreateReply = LocalDatabase.ExecuteLocalSQL(bld.ToString)
+            If CreateReply.Success = False Then
+                RVal.Success = False
+                RVal.ErrorContext = CreateReply.ErrorContext
+                Return RVal
+            End If
 
             If LocalDBDetectedTableVersionNo.ReplyObject = -1 Then
                 'Insert version number into tblSYNCTables Table
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',3)")
+                CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',3)")
+                If CreateReply.Success = False Then
+                    RVal.Success = False
+                    RVal.ErrorContext = CreateReply.ErrorContext
+                    Return RVal
+                End If
             Else
                 'Update version number Table
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=3 where TableName = '" & TableName & "'")
+                CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=3 where TableName = '" & TableName & "'")
+                If CreateReply.Success = False Then
+                    RVal.Success = False
+                    RVal.ErrorContext = CreateReply.ErrorContext
+                    Return RVal
+                End If
             End If
 
             RVal.ReplyObject = False
@@ -263,7 +283,7 @@ Public Class ResourceTypeProxy
                             cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncResourceTypeModel.LastSyncDateTime)
+                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncResourceTypeModel.LastSyncDateTime))
                         End If
 
                         Await cmdUpdate.ExecuteNonQueryAsync()
@@ -285,7 +305,7 @@ Public Class ResourceTypeProxy
                             cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncResourceTypeModel.LastSyncDateTime))
                         End If
 
