@@ -68,13 +68,28 @@ Public Class SMSPriceProxy
                     strSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                     strSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                     strSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                    LocalDatabase.ExecuteLocalSQL(strSQL.ToString)
+                    Dim myCreateResults = LocalDatabase.ExecuteLocalSQL(strSQL.ToString)
+                    If Not myCreateResults.Success Then
+                        rVal.Success = False
+                        rVal.ErrorContext = myCreateResults.ErrorContext
+                        Return rVal
+                    End If
                     ' A version of -1 means tblSyncTables has no row for this table yet, so
                     ' one is inserted rather than updated.
                     If intLocalVersionNo = -1 Then
-                        LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tblName & "'," & intExpectedVersionNo & ")")
+                        myCreateResults = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tblName & "'," & intExpectedVersionNo & ")")
+                        If Not myCreateResults.Success Then
+                            rVal.Success = False
+                            rVal.ErrorContext = myCreateResults.ErrorContext
+                            Return rVal
+                        End If
                     Else
-                        LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & intExpectedVersionNo & " where TableName = '" & tblName & "'")
+                        myCreateResults = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & intExpectedVersionNo & " where TableName = '" & tblName & "'")
+                        If Not myCreateResults.Success Then
+                            rVal.Success = False
+                            rVal.ErrorContext = myCreateResults.ErrorContext
+                            Return rVal
+                        End If
                     End If
                     ' Signals to the caller that the table is freshly created and holds no
                     ' rows.
@@ -211,7 +226,7 @@ Public Class SMSPriceProxy
                             sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             sqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", smsPrice.LastSyncDateTime)
+                            sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", smsPrice.LastSyncDateTime))
                         End If
                         Await sqlUpdate.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -234,7 +249,7 @@ Public Class SMSPriceProxy
                             sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", smsPrice.LastSyncDateTime))
                         End If
                         Await sqlInsert.ExecuteNonQueryAsync()
