@@ -52,7 +52,7 @@ Public Class SchoolCategoryProxy
           If Not LocalDropReply.Success Then
             ValidateLocalTable.Success = False
             ValidateLocalTable.ErrorContext = LocalDropReply.ErrorContext
-            Return LocalDropReply
+            Exit Function
           End If
         End If
         Dim LocalCreateTableSQL As New System.Text.StringBuilder
@@ -63,13 +63,28 @@ Public Class SchoolCategoryProxy
         LocalCreateTableSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         LocalCreateTableSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         LocalCreateTableSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        DataProxy.LocalDatabase.ExecuteLocalSQL(LocalCreateTableSQL.ToString)
+        Dim LocalCreateReply = DataProxy.LocalDatabase.ExecuteLocalSQL(LocalCreateTableSQL.ToString)
+        If Not LocalCreateReply.Success Then
+          ValidateLocalTable.Success = False
+          ValidateLocalTable.ErrorContext = LocalCreateReply.ErrorContext
+          Exit Function
+        End If
         ' A version of -1 is treated as having no row in tblSyncTables, so one is inserted. Any
         ' other value updates the existing row.
         If LocalVersionNoReply.ReplyObject = -1 Then
-          DataProxy.LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{LocalTableName}',{NewVersionNo})")
+          LocalCreateReply = DataProxy.LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{LocalTableName}',{NewVersionNo})")
+          If Not LocalCreateReply.Success Then
+            ValidateLocalTable.Success = False
+            ValidateLocalTable.ErrorContext = LocalCreateReply.ErrorContext
+            Exit Function
+          End If
         Else
-          DataProxy.LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={NewVersionNo} where TableName = '{LocalTableName}'")
+          LocalCreateReply = DataProxy.LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={NewVersionNo} where TableName = '{LocalTableName}'")
+          If Not LocalCreateReply.Success Then
+            ValidateLocalTable.Success = False
+            ValidateLocalTable.ErrorContext = LocalCreateReply.ErrorContext
+            Exit Function
+          End If
         End If
         ' False tells the caller the table was just created empty. True means the existing table
         ' was kept. GetSchoolCategoryToSyncAsync passes this flag on to GetToSyncAsync.
@@ -203,7 +218,7 @@ Public Class SchoolCategoryProxy
               LocalUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
             Else
               LocalUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
-              LocalUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", syncSchoolCategory.LastSyncDateTime)
+              LocalUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{syncSchoolCategory.LastSyncDateTime:yyyy-MM-dd HH:mm}")
             End If
             Await LocalUpdateCommand.ExecuteNonQueryAsync
           Catch ex As Exception
@@ -222,7 +237,7 @@ Public Class SchoolCategoryProxy
               LocalInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
               LocalInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
             Else
-              LocalInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+              LocalInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm}")
               LocalInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{syncSchoolCategory.LastSyncDateTime:yyyy-MM-dd HH:mm}")
             End If
             Await LocalInsertCommand.ExecuteNonQueryAsync
