@@ -132,7 +132,7 @@ Partial Public Class SchoolProxy
                         sqlCMDUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         ' A client edit keeps the model's last sync time, so the row still shows
                         ' when it last matched the server.
-                        sqlCMDUpdate.Parameters.AddWithValue("@LastSyncDateTime", _syncSchoolModel.LastSyncDateTime)
+                        sqlCMDUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", _syncSchoolModel.LastSyncDateTime))
                     End If
 
                     Try
@@ -172,7 +172,7 @@ Partial Public Class SchoolProxy
                         sqlCMDInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                     Else
                         'This is a client update
-                        sqlCMDInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                        sqlCMDInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         sqlCMDInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", _syncSchoolModel.LastSyncDateTime))
                     End If
 
