@@ -153,7 +153,7 @@ Partial Public Class ServiceTypeProxy
                             updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             updateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            updateCommand.Parameters.AddWithValue("@LastSyncDateTime", parsedModel.LastSyncDateTime)
+                            updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", parsedModel.LastSyncDateTime))
                         End If
 
                         ' The affected row count is not checked. An update that matches nothing
@@ -228,7 +228,7 @@ Partial Public Class ServiceTypeProxy
                             insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            insertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", parsedModel.LastSyncDateTime))
                         End If
 
