@@ -135,7 +135,7 @@ Partial Public Class StudyMemberProxy
                         Else
 
                             comUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            comUpdate.Parameters.AddWithValue("@LastSyncDateTime", item.LastSyncDateTime)
+                            comUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", item.LastSyncDateTime))
 
                         End If
 
@@ -188,7 +188,7 @@ Partial Public Class StudyMemberProxy
 
                             comInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            comInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            comInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             comInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", item.LastSyncDateTime))
                         End If
 
