@@ -51,7 +51,7 @@ Public Class SubjectProxy
                     If vSRC2.Success = False Then
                         vSRC.Success = False
                         vSRC.ErrorContext = vSRC2.ErrorContext
-                        Return vSRC2
+                        Return vSRC
                     End If
                 End If
 
@@ -64,12 +64,27 @@ Public Class SubjectProxy
                 vSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 vSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 vSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(vSQL.ToString)
+                Dim vSRC3 = LocalDatabase.ExecuteLocalSQL(vSQL.ToString)
+                If vSRC3.Success = False Then
+                    vSRC.Success = False
+                    vSRC.ErrorContext = vSRC3.ErrorContext
+                    Return vSRC
+                End If
 
                 If vVersionSRC.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & vTable & "'," & vExpectedVersion & ")")
+                    vSRC3 = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & vTable & "'," & vExpectedVersion & ")")
+                    If vSRC3.Success = False Then
+                        vSRC.Success = False
+                        vSRC.ErrorContext = vSRC3.ErrorContext
+                        Return vSRC
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & vExpectedVersion & " where TableName = '" & vTable & "'")
+                    vSRC3 = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & vExpectedVersion & " where TableName = '" & vTable & "'")
+                    If vSRC3.Success = False Then
+                        vSRC.Success = False
+                        vSRC.ErrorContext = vSRC3.ErrorContext
+                        Return vSRC
+                    End If
                 End If
 
                 vSRC.ReplyObject = False
@@ -234,7 +249,7 @@ Public Class SubjectProxy
                             vUpdateSQLCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             vUpdateSQLCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            vUpdateSQLCmd.Parameters.AddWithValue("@LastSyncDateTime", syncSubjectModel.LastSyncDateTime)
+                            vUpdateSQLCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncSubjectModel.LastSyncDateTime))
                         End If
 
                         Await vUpdateSQLCmd.ExecuteNonQueryAsync()
@@ -260,7 +275,7 @@ Public Class SubjectProxy
                             vInssertSQLCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             vInssertSQLCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            vInssertSQLCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            vInssertSQLCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             vInssertSQLCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncSubjectModel.LastSyncDateTime))
                         End If
 
