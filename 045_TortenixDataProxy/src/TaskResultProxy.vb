@@ -24,7 +24,7 @@ Public Class TaskResultProxy
     ''' <summary>
     ''' This method makes sure the local table exists at the required version. ReplyObject is True
     ''' when the existing table was already valid and False when it was just created. Success is
-    ''' False if reading the version, checking the table or dropping it fails.
+    ''' False if reading the version, checking the table, dropping it or creating it fails.
     ''' </summary>
     Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As ServerObjectReplyContext(Of Boolean)
         Dim ReplyContext As New ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
@@ -58,7 +58,7 @@ Public Class TaskResultProxy
                     If Not dropReply.Success Then
                         ReplyContext.Success = False
                         ReplyContext.ErrorContext = dropReply.ErrorContext
-                        Return dropReply
+                        Return ReplyContext
                     End If
                 End If
 
@@ -78,14 +78,29 @@ Public Class TaskResultProxy
                 sqlCreateTable.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sqlCreateTable.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(sqlCreateTable.ToString)
+                Dim createReply = LocalDatabase.ExecuteLocalSQL(sqlCreateTable.ToString)
+                If Not createReply.Success Then
+                    ReplyContext.Success = False
+                    ReplyContext.ErrorContext = createReply.ErrorContext
+                    Return ReplyContext
+                End If
 
                 ' A version of -1 is taken to mean there is no tblSyncTables row yet, so one is
                 ' inserted. Any other value is updated in place.
                 If tableVersionReply.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sTaskResultTableObjectName & "',2)")
+                    createReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sTaskResultTableObjectName & "',2)")
+                    If Not createReply.Success Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = createReply.ErrorContext
+                        Return ReplyContext
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & sTaskResultTableObjectName & "'")
+                    createReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & sTaskResultTableObjectName & "'")
+                    If Not createReply.Success Then
+                        ReplyContext.Success = False
+                        ReplyContext.ErrorContext = createReply.ErrorContext
+                        Return ReplyContext
+                    End If
                 End If
 
                 ' False tells callers the table was just created and is empty.
@@ -264,7 +279,7 @@ Public Class TaskResultProxy
                             updateSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             updateSQLiteCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            updateSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", syncTaskResult.LastSyncDateTime)
+                            updateSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncTaskResult.LastSyncDateTime))
                         End If
 
                         Try
@@ -295,7 +310,7 @@ Public Class TaskResultProxy
                             insertSQLiteCommand.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
                             insertSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            insertSQLiteCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            insertSQLiteCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             insertSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncTaskResult.LastSyncDateTime))
                         End If
 
