@@ -65,7 +65,7 @@ Public Class TeacherContractYearProxy
                     dropReply = LocalDatabase.ExecuteLocalSQL("Drop table " & localTableName)
                     If Not dropReply.Success Then
                         ret.Success = False : ret.ErrorContext = dropReply.ErrorContext
-                        Return dropReply
+                        Return ret
                     End If
                 End If
 
@@ -139,7 +139,11 @@ Public Class TeacherContractYearProxy
                 sqlCreate.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sqlCreate.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sqlCreate.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+                Dim createReply = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+                If Not createReply.Success Then
+                    ret.Success = False : ret.ErrorContext = createReply.ErrorContext
+                    Return ret
+                End If
 
                 sqlCreate = New StringBuilder
                 ' Index names carry the table name, e.g.
@@ -147,19 +151,35 @@ Public Class TeacherContractYearProxy
                 ' sit in one database without a name clash. These two indexes match the
                 ' by-academic-year and by-contract lookups.
                 sqlCreate.AppendLine("CREATE INDEX " & localTableName & "_AcademicYear On " & localTableName & " (AcademicYear)")
-                LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+                createReply = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+                If Not createReply.Success Then
+                    ret.Success = False : ret.ErrorContext = createReply.ErrorContext
+                    Return ret
+                End If
                 sqlCreate = New StringBuilder
                 sqlCreate.AppendLine("CREATE INDEX " & localTableName & "_TeacherContract On " & localTableName & " (TeacherContract)")
 
-                LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+                createReply = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+                If Not createReply.Success Then
+                    ret.Success = False : ret.ErrorContext = createReply.ErrorContext
+                    Return ret
+                End If
 
                 ' A version of -1 is taken to mean there is no row in tblSyncTables yet, so one is
                 ' inserted. Otherwise the existing row is updated. The 1 written here must equal
                 ' ClientVersionNo, or the next validation rebuilds the table again.
                 If versionReply.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & localTableName & "',1)")
+                    createReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & localTableName & "',1)")
+                    If Not createReply.Success Then
+                        ret.Success = False : ret.ErrorContext = createReply.ErrorContext
+                        Return ret
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & localTableName & "'")
+                    createReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & localTableName & "'")
+                    If Not createReply.Success Then
+                        ret.Success = False : ret.ErrorContext = createReply.ErrorContext
+                        Return ret
+                    End If
                 End If
                 ' Tells callers the table is new and empty.
                 ret.ReplyObject = False
@@ -505,7 +525,7 @@ Public Class TeacherContractYearProxy
                                 coupdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             Else
                                 coupdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                                coupdate.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                                coupdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", model.LastSyncDateTime))
                             End If
                             ' On failure, Exit For stops at the first failing model. The error
                             ' context carries the command text from DocumentSQLiteCommand.
@@ -582,7 +602,7 @@ Public Class TeacherContractYearProxy
                                 coupsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 coupsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             Else
-                                coupsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                coupsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                                 coupsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", model.LastSyncDateTime))
                             End If
                             Await coupsert.ExecuteNonQueryAsync()
