@@ -34,7 +34,7 @@ Public Class TeacherFTEProxy
                If rpDropTable.Success = False Then
                   Result.Success = False
                   Result.ErrorContext = rpDropTable.ErrorContext
-                  Return rpDropTable
+                  Return Result
                End If
             End If
             Dim SQL As New StringBuilder
@@ -46,14 +46,34 @@ Public Class TeacherFTEProxy
             SQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
             SQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             SQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-            LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+            Dim rpCreateTable = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+            If rpCreateTable.Success = False Then
+               Result.Success = False
+               Result.ErrorContext = rpCreateTable.ErrorContext
+               Return Result
+            End If
             SQL = New StringBuilder
             SQL.AppendLine("CREATE INDEX " & TableNameToVerify & "_TeacherID On " & TableNameToVerify & " (TeacherID)")
-            LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+            rpCreateTable = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+            If rpCreateTable.Success = False Then
+               Result.Success = False
+               Result.ErrorContext = rpCreateTable.ErrorContext
+               Return Result
+            End If
             If rpFoundVersion.ReplyObject = -1 Then
-               LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableNameToVerify & "',1)")
+               rpCreateTable = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableNameToVerify & "',1)")
+               If rpCreateTable.Success = False Then
+                  Result.Success = False
+                  Result.ErrorContext = rpCreateTable.ErrorContext
+                  Return Result
+               End If
             Else
-               LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableNameToVerify & "'")
+               rpCreateTable = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableNameToVerify & "'")
+               If rpCreateTable.Success = False Then
+                  Result.Success = False
+                  Result.ErrorContext = rpCreateTable.ErrorContext
+                  Return Result
+               End If
             End If
             Result.ReplyObject = False
          End If
@@ -166,7 +186,7 @@ Public Class TeacherFTEProxy
                      UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                   Else
                      UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                     UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", syncTeacherFTEModel.LastSyncDateTime)
+                     UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncTeacherFTEModel.LastSyncDateTime))
                   End If
                   Await UpdateCmd.ExecuteNonQueryAsync.ConfigureAwait(False)
                Catch ex As Exception
@@ -186,7 +206,7 @@ Public Class TeacherFTEProxy
                      InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                      InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                   Else
-                     InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                     InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                      InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncTeacherFTEModel.LastSyncDateTime))
                   End If
                   Await InsertCmd.ExecuteNonQueryAsync.ConfigureAwait(False)
