@@ -119,7 +119,7 @@ Partial Public Class TeacherProxy
                             ' A record that is not in sync is stamped as modified now in the same
                             ' minute format, and it keeps the LastSyncDateTime it arrived with.
                             updCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            updCommand.Parameters.AddWithValue("@LastSyncDateTime", record.LastSyncDateTime)
+                            updCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", record.LastSyncDateTime))
                         End If
                         ' The number of affected rows is not checked, so an update that matches no
                         ' row still counts as success.
@@ -177,10 +177,8 @@ Partial Public Class TeacherProxy
                             insCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
 
                         Else
-                            ' Unlike the update path, ModifiedDateTime is bound here as a DateTime
-                            ' value rather than the minute-formatted string. The record's own
-                            ' LastSyncDateTime is formatted to the minute.
-                            insCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            ' The record's own LastSyncDateTime is formatted to the minute.
+                            insCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             insCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", record.LastSyncDateTime))
                         End If
                         Await insCommand.ExecuteNonQueryAsync()
