@@ -29,7 +29,7 @@ Public Class TeacherQualificationProxy
                     If Not dropLocalReply.Success Then
                         retVal.Success = False
                         retVal.ErrorContext = dropLocalReply.ErrorContext
-                        Return dropLocalReply
+                        Return retVal
                     End If
                 End If
                 Dim sb As New System.Text.StringBuilder
@@ -173,7 +173,7 @@ Public Class TeacherQualificationProxy
                             updateSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             updateSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            updateSQL.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                            updateSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await updateSQL.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -192,7 +192,7 @@ Public Class TeacherQualificationProxy
                             insertsql.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             insertsql.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            insertsql.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            insertsql.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             insertsql.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await insertsql.ExecuteNonQueryAsync
