@@ -52,7 +52,7 @@ Public Class TortenixFormItemProxy
                     sdr = LocalDatabase.ExecuteLocalSQL("Drop table " & TableName)
                     If Not sdr.Success Then
                         rm.Success = False : rm.ErrorContext = sdr.ErrorContext
-                        Return sdr
+                        Return rm
                     End If
                 End If
                 Dim sb As New StringBuilder
@@ -72,20 +72,36 @@ Public Class TortenixFormItemProxy
                 sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                sdr = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not sdr.Success Then
+                    rm.Success = False : rm.ErrorContext = sdr.ErrorContext
+                    Return rm
+                End If
 
                 sb = New System.Text.StringBuilder
                 ' Supports the lookups that filter on TortenixForm.
                 sb.AppendLine("CREATE INDEX " & TableName & "_TortenixForm On " & TableName & " (TortenixForm)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                sdr = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not sdr.Success Then
+                    rm.Success = False : rm.ErrorContext = sdr.ErrorContext
+                    Return rm
+                End If
 
                 ' A stored version of -1 is taken to mean that tblSyncTables has no row for this
                 ' table yet, so a row is inserted. Any other value means a row exists and its
                 ' VersionNo is updated in place.
                 If tvn.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentVersion & ")")
+                    sdr = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentVersion & ")")
+                    If Not sdr.Success Then
+                        rm.Success = False : rm.ErrorContext = sdr.ErrorContext
+                        Return rm
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersion & " where TableName = '" & TableName & "'")
+                    sdr = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersion & " where TableName = '" & TableName & "'")
+                    If Not sdr.Success Then
+                        rm.Success = False : rm.ErrorContext = sdr.ErrorContext
+                        Return rm
+                    End If
                 End If
                 ' False tells callers such as GetTortenixFormItemToSyncAsync that the table is
                 ' newly built and holds no rows.
@@ -269,7 +285,7 @@ Public Class TortenixFormItemProxy
                             sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             sqlUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                            sqlUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await sqlUpdate.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -297,7 +313,7 @@ Public Class TortenixFormItemProxy
                             sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            sqlInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             sqlInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await sqlInsert.ExecuteNonQueryAsync()
