@@ -34,7 +34,7 @@ Public Class TortenixFormProxy
                 If Not (DropSQLRC.Success) Then
                     RC.Success = False
                     RC.ErrorContext = DropSQLRC.ErrorContext
-                    Return DropSQLRC
+                    Return RC
                 End If
             End If
             SQL = New StringBuilder()
@@ -46,12 +46,27 @@ Public Class TortenixFormProxy
             SQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
             SQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             SQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-            LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+            Dim CreateSQLRC = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+            If Not (CreateSQLRC.Success) Then
+                RC.Success = False
+                RC.ErrorContext = CreateSQLRC.ErrorContext
+                Return RC
+            End If
 
             If VersionRC.ReplyObject = -1 Then
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentVersion & ")")
+                CreateSQLRC = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentVersion & ")")
+                If Not (CreateSQLRC.Success) Then
+                    RC.Success = False
+                    RC.ErrorContext = CreateSQLRC.ErrorContext
+                    Return RC
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersion & " where TableName = '" & TableName & "'")
+                CreateSQLRC = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersion & " where TableName = '" & TableName & "'")
+                If Not (CreateSQLRC.Success) Then
+                    RC.Success = False
+                    RC.ErrorContext = CreateSQLRC.ErrorContext
+                    Return RC
+                End If
             End If
             RC.ReplyObject = False
         End If
@@ -178,7 +193,7 @@ Public Class TortenixFormProxy
                             UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Model.LastSyncDateTime))
                         End If
                         Await UpdateCommand.ExecuteNonQueryAsync()
                     Catch Ex As Exception
@@ -198,7 +213,7 @@ Public Class TortenixFormProxy
                             InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Model.LastSyncDateTime))
                         End If
                         Await InsertCommand.ExecuteNonQueryAsync()
