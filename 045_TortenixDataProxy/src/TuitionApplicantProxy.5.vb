@@ -111,7 +111,7 @@ Partial Public Class TuitionApplicantProxy
                             updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             updateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            updateCommand.Parameters.AddWithValue("@LastSyncDateTime", syncTuitionApplicantModel.LastSyncDateTime)
+                            updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncTuitionApplicantModel.LastSyncDateTime))
                         End If
                         Await updateCommand.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -159,7 +159,7 @@ Partial Public Class TuitionApplicantProxy
                             insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            insertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            insertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             insertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncTuitionApplicantModel.LastSyncDateTime))
                         End If
                         Await insertCommand.ExecuteNonQueryAsync()
