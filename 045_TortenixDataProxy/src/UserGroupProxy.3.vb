@@ -102,7 +102,7 @@ Partial Public Class UserGroupProxy
                             UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                            UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", model.LastSyncDateTime))
                         End If
 
                         Await UpdateCmd.ExecuteNonQueryAsync
@@ -124,7 +124,7 @@ Partial Public Class UserGroupProxy
                             InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", model.LastSyncDateTime))
                         End If
 
