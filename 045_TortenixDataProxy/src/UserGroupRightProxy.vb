@@ -46,7 +46,7 @@ Public Class UserGroupRightProxy
                     If Not LocalDrop.Success Then
                         cmd.Success = False
                         cmd.ErrorContext = LocalDrop.ErrorContext
-                        Return LocalDrop
+                        Return cmd
                     End If
                 End If
 
@@ -63,16 +63,36 @@ Public Class UserGroupRightProxy
                 strSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
 
-                LocalDatabase.ExecuteLocalSQL(strSQL.ToString)
+                Dim LocalCreate = LocalDatabase.ExecuteLocalSQL(strSQL.ToString)
+                If Not LocalCreate.Success Then
+                    cmd.Success = False
+                    cmd.ErrorContext = LocalCreate.ErrorContext
+                    Return cmd
+                End If
 
                 strSQL = New Text.StringBuilder
                 strSQL.AppendLine("CREATE INDEX " & strTableName & "_UserGroup On " & strTableName & " (UserGroup)")
-                LocalDatabase.ExecuteLocalSQL(strSQL.ToString)
+                LocalCreate = LocalDatabase.ExecuteLocalSQL(strSQL.ToString)
+                If Not LocalCreate.Success Then
+                    cmd.Success = False
+                    cmd.ErrorContext = LocalCreate.ErrorContext
+                    Return cmd
+                End If
 
                 If LocalObject.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & strTableName & "',1)")
+                    LocalCreate = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & strTableName & "',1)")
+                    If Not LocalCreate.Success Then
+                        cmd.Success = False
+                        cmd.ErrorContext = LocalCreate.ErrorContext
+                        Return cmd
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & LocalVersion & " where TableName = '" & strTableName & "'")
+                    LocalCreate = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & LocalVersion & " where TableName = '" & strTableName & "'")
+                    If Not LocalCreate.Success Then
+                        cmd.Success = False
+                        cmd.ErrorContext = LocalCreate.ErrorContext
+                        Return cmd
+                    End If
 
                 End If
                 cmd.ReplyObject = False
@@ -245,7 +265,7 @@ Public Class UserGroupRightProxy
                             cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await cmdUpdate.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -267,7 +287,7 @@ Public Class UserGroupRightProxy
                             cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await cmdInsert.ExecuteNonQueryAsync
