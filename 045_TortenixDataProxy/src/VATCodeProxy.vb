@@ -56,11 +56,26 @@ Public Class VATCodeProxy
                 vSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 vSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 vSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(vSQL.ToString)
+                Dim vReply3 = LocalDatabase.ExecuteLocalSQL(vSQL.ToString)
+                If vReply3.Success = False Then
+                    vReply.Success = False
+                    vReply.ErrorContext = vReply3.ErrorContext
+                    Return vReply
+                End If
                 If vObjectVersionReply.ReplyObject() = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & vTableName & "'," & vTargetVersionNo & ")")
+                    vReply3 = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & vTableName & "'," & vTargetVersionNo & ")")
+                    If vReply3.Success = False Then
+                        vReply.Success = False
+                        vReply.ErrorContext = vReply3.ErrorContext
+                        Return vReply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & vTargetVersionNo & " where TableName = '" & vTableName & "'")
+                    vReply3 = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & vTargetVersionNo & " where TableName = '" & vTableName & "'")
+                    If vReply3.Success = False Then
+                        vReply.Success = False
+                        vReply.ErrorContext = vReply3.ErrorContext
+                        Return vReply
+                    End If
                 End If
                 vReply.ReplyObject = False
             End If
@@ -193,7 +208,7 @@ Public Class VATCodeProxy
                             vInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             vInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            vInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", syncVATCodeModel.LastSyncDateTime)
+                            vInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncVATCodeModel.LastSyncDateTime))
                         End If
                         Await vInsertCommand.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -213,7 +228,7 @@ Public Class VATCodeProxy
                         vUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         vUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                     Else
-                        vUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                        vUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         vUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncVATCodeModel.LastSyncDateTime))
                     End If
 
