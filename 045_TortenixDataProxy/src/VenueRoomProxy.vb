@@ -38,7 +38,7 @@ Public Class VenueRoomProxy
                     If ExecuteReply.Success = False Then
                         cmd.Success = ExecuteReply.Success
                         cmd.ErrorContext = ExecuteReply.ErrorContext
-                        Return ExecuteReply
+                        Return cmd
                     End If
                 End If
                 Dim SQLBuilder As New Text.StringBuilder
@@ -51,12 +51,27 @@ Public Class VenueRoomProxy
 
                 SQLBuilder.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 SQLBuilder.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(SQLBuilder.ToString)
+                Dim CreateReply = LocalDatabase.ExecuteLocalSQL(SQLBuilder.ToString)
+                If CreateReply.Success = False Then
+                    cmd.Success = CreateReply.Success
+                    cmd.ErrorContext = CreateReply.ErrorContext
+                    Return cmd
+                End If
 
                 If LocalVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',3)")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',3)")
+                    If CreateReply.Success = False Then
+                        cmd.Success = CreateReply.Success
+                        cmd.ErrorContext = CreateReply.ErrorContext
+                        Return cmd
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=3 where TableName = '" & TableName & "'")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=3 where TableName = '" & TableName & "'")
+                    If CreateReply.Success = False Then
+                        cmd.Success = CreateReply.Success
+                        cmd.ErrorContext = CreateReply.ErrorContext
+                        Return cmd
+                    End If
                 End If
                 cmd.ReplyObject = False
 
@@ -183,7 +198,7 @@ Public Class VenueRoomProxy
                             UpdateSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             UpdateSQLiteCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            UpdateSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", syncVenueRoom.LastSyncDateTime)
+                            UpdateSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncVenueRoom.LastSyncDateTime))
                         End If
 
                         Await UpdateSQLiteCommand.ExecuteNonQueryAsync
@@ -204,7 +219,7 @@ Public Class VenueRoomProxy
                             InsertSQLiteCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            InsertSQLiteCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            InsertSQLiteCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             InsertSQLiteCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncVenueRoom.LastSyncDateTime))
                         End If
 
