@@ -54,7 +54,7 @@ Public Class VisionAssignmentItemProxy
                 If Not SqlRctx.Success Then
                     ReplyContext.Success = False
                     ReplyContext.ErrorContext = SqlRctx.ErrorContext
-                    Return SqlRctx
+                    Return ReplyContext
                 End If
 
             End If
@@ -71,27 +71,57 @@ Public Class VisionAssignmentItemProxy
 
             SQLComm.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             SQLComm.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-            LocalDatabase.ExecuteLocalSQL(SQLComm.ToString)
+            Dim CreateRctx = LocalDatabase.ExecuteLocalSQL(SQLComm.ToString)
+            If Not CreateRctx.Success Then
+                ReplyContext.Success = False
+                ReplyContext.ErrorContext = CreateRctx.ErrorContext
+                Return ReplyContext
+            End If
 
             SQLComm = New StringBuilder
             ' The indexes support the lookups by workflow item, by assignment, and by both
             ' together.
             SQLComm.AppendLine("CREATE INDEX " & TableName & "_VisionWorkflowItem On " & TableName & " (VisionWorkflowItem)")
-            LocalDatabase.ExecuteLocalSQL(SQLComm.ToString)
+            CreateRctx = LocalDatabase.ExecuteLocalSQL(SQLComm.ToString)
+            If Not CreateRctx.Success Then
+                ReplyContext.Success = False
+                ReplyContext.ErrorContext = CreateRctx.ErrorContext
+                Return ReplyContext
+            End If
             SQLComm = New StringBuilder
             SQLComm.AppendLine("CREATE INDEX " & TableName & "_VisionAssignment On " & TableName & " (VisionAssignment)")
-            LocalDatabase.ExecuteLocalSQL(SQLComm.ToString)
+            CreateRctx = LocalDatabase.ExecuteLocalSQL(SQLComm.ToString)
+            If Not CreateRctx.Success Then
+                ReplyContext.Success = False
+                ReplyContext.ErrorContext = CreateRctx.ErrorContext
+                Return ReplyContext
+            End If
             SQLComm = New StringBuilder
             SQLComm.AppendLine("CREATE INDEX " & TableName & "_VisionAssignmentVisionWorkflowItem On " & TableName & " (VisionAssignment,VisionWorkflowItem)")
-            LocalDatabase.ExecuteLocalSQL(SQLComm.ToString)
+            CreateRctx = LocalDatabase.ExecuteLocalSQL(SQLComm.ToString)
+            If Not CreateRctx.Success Then
+                ReplyContext.Success = False
+                ReplyContext.ErrorContext = CreateRctx.ErrorContext
+                Return ReplyContext
+            End If
 
 
             ' A version of -1 means tblSyncTables has no row for this table yet, so one is
             ' inserted. Otherwise the existing row is updated.
             If TableVersionctx.ReplyObject = -1 Then
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentVersion & ")")
+                CreateRctx = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & CurrentVersion & ")")
+                If Not CreateRctx.Success Then
+                    ReplyContext.Success = False
+                    ReplyContext.ErrorContext = CreateRctx.ErrorContext
+                    Return ReplyContext
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersion & " where TableName = '" & TableName & "'")
+                CreateRctx = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersion & " where TableName = '" & TableName & "'")
+                If Not CreateRctx.Success Then
+                    ReplyContext.Success = False
+                    ReplyContext.ErrorContext = CreateRctx.ErrorContext
+                    Return ReplyContext
+                End If
             End If
             ' False tells callers the table was just created empty. True means it was already at
             ' the current version.
@@ -289,7 +319,7 @@ Public Class VisionAssignmentItemProxy
                             sqlCommUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             sqlCommUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            sqlCommUpdate.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                            sqlCommUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", model.LastSyncDateTime))
                         End If
 
                         Await sqlCommUpdate.ExecuteNonQueryAsync()
@@ -315,7 +345,7 @@ Public Class VisionAssignmentItemProxy
                         Else
                             ' This branch binds the DateTime object itself rather than the
                             ' minute-precision text used elsewhere.
-                            sqlCommInsert.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            sqlCommInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             sqlCommInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", model.LastSyncDateTime))
                         End If
 
