@@ -108,7 +108,7 @@ Partial Public Class VisionAssignmentProxy
                             UpdatelocalPath.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             UpdatelocalPath.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            UpdatelocalPath.Parameters.AddWithValue("@LastSyncDateTime", syncModel.LastSyncDateTime)
+                            UpdatelocalPath.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncModel.LastSyncDateTime))
                         End If
                         'Perform Update
                         Await UpdatelocalPath.ExecuteNonQueryAsync
@@ -143,7 +143,7 @@ Partial Public Class VisionAssignmentProxy
                             InsertlocalPath.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertlocalPath.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            InsertlocalPath.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            InsertlocalPath.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             InsertlocalPath.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncModel.LastSyncDateTime))
                         End If
 
