@@ -55,7 +55,7 @@ Public Class VisionObservationCategoryProxy
                     If Not DropTable.Success Then
                         Reply.Success = False
                         Reply.ErrorContext = DropTable.ErrorContext
-                        Return DropTable
+                        Return Reply
                     End If
                 End If
 
@@ -76,22 +76,42 @@ Public Class VisionObservationCategoryProxy
                 VisionObservationCategoryTableSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 VisionObservationCategoryTableSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(VisionObservationCategoryTableSQL.ToString)
+                Dim CreateTable = LocalDatabase.ExecuteLocalSQL(VisionObservationCategoryTableSQL.ToString)
+                If Not CreateTable.Success Then
+                    Reply.Success = False
+                    Reply.ErrorContext = CreateTable.ErrorContext
+                    Return Reply
+                End If
 
                 VisionObservationCategoryTableSQL = New System.Text.StringBuilder
                 ' This index serves the section filter in
                 ' VisionObservationCategoryLookupByVisionObservationSectionAsync.
                 VisionObservationCategoryTableSQL.AppendLine("CREATE INDEX " & VisionObservationCategoryTableName & "_VisionObservationSection On " & VisionObservationCategoryTableName & " (VisionObservationSection)")
-                LocalDatabase.ExecuteLocalSQL(VisionObservationCategoryTableSQL.ToString)
+                CreateTable = LocalDatabase.ExecuteLocalSQL(VisionObservationCategoryTableSQL.ToString)
+                If Not CreateTable.Success Then
+                    Reply.Success = False
+                    Reply.ErrorContext = CreateTable.ErrorContext
+                    Return Reply
+                End If
 
                 ' A version of -1 is treated as having no tblSyncTables row yet, so a row is
                 ' inserted. Any other value updates the existing row.
                 If LocalTableVersion.ReplyObject = -1 Then
                     ' The stored version is written as the literal 1, so raising VersionNo
                     ' also means changing both of these statements.
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & VisionObservationCategoryTableName & "',1)")
+                    CreateTable = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & VisionObservationCategoryTableName & "',1)")
+                    If Not CreateTable.Success Then
+                        Reply.Success = False
+                        Reply.ErrorContext = CreateTable.ErrorContext
+                        Return Reply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & VisionObservationCategoryTableName & "'")
+                    CreateTable = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & VisionObservationCategoryTableName & "'")
+                    If Not CreateTable.Success Then
+                        Reply.Success = False
+                        Reply.ErrorContext = CreateTable.ErrorContext
+                        Return Reply
+                    End If
                 End If
                 ' False tells callers the table is new and empty.
                 ' GetVisionObservationCategoryToSyncAsync passes this value on to
@@ -270,7 +290,7 @@ ByVal Offset As Integer, ByVal Take As Integer, Optional UseMaster As Boolean = 
                             UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", M.LastSyncDateTime)
+                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", M.LastSyncDateTime))
                         End If
                         Await UpdateCommand.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -294,7 +314,7 @@ ByVal Offset As Integer, ByVal Take As Integer, Optional UseMaster As Boolean = 
                             InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", M.LastSyncDateTime))
                         End If
                         Await InsertCommand.ExecuteNonQueryAsync
