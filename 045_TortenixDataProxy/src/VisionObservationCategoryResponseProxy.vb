@@ -57,28 +57,58 @@ Public Class VisionObservationCategoryResponseProxy
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
                 'Create Table
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim CreateReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If CreateReply.Success = False Then
+                    xSR.Success = False
+                    xSR.ErrorContext = CreateReply.ErrorContext
+                    Return xSR
+                End If
 
 
                 'If Index do not exists add Index
                 sb = New StringBuilder
                 sb.AppendLine("CREATE INDEX " & TableName & "_VisionObservationSectionResponse On " & TableName & " (VisionObservationSectionResponse)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If CreateReply.Success = False Then
+                    xSR.Success = False
+                    xSR.ErrorContext = CreateReply.ErrorContext
+                    Return xSR
+                End If
 
                 'If Index do not exists add Index
                 sb = New StringBuilder
                 sb.AppendLine("CREATE INDEX " & TableName & "_VisionObservationCategory On " & TableName & " (VisionObservationCategory)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If CreateReply.Success = False Then
+                    xSR.Success = False
+                    xSR.ErrorContext = CreateReply.ErrorContext
+                    Return xSR
+                End If
 
                 'If Index do not exists add Index
                 sb = New StringBuilder
                 sb.AppendLine("CREATE INDEX " & TableName & "_VisionObservationSectionResponseVisionObservationCategory On " & TableName & " (VisionObservationSectionResponse,VisionObservationCategory)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If CreateReply.Success = False Then
+                    xSR.Success = False
+                    xSR.ErrorContext = CreateReply.ErrorContext
+                    Return xSR
+                End If
 
                 If VersionNo = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                    If CreateReply.Success = False Then
+                        xSR.Success = False
+                        xSR.ErrorContext = CreateReply.ErrorContext
+                        Return xSR
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                    If CreateReply.Success = False Then
+                        xSR.Success = False
+                        xSR.ErrorContext = CreateReply.ErrorContext
+                        Return xSR
+                    End If
                 End If
 
                 xSR.ReplyObject = False
@@ -234,7 +264,7 @@ Public Class VisionObservationCategoryResponseProxy
                             UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             UpdateCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                            UpdateCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await UpdateCMD.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -255,7 +285,7 @@ Public Class VisionObservationCategoryResponseProxy
                             InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await InsertCMD.ExecuteNonQueryAsync()
