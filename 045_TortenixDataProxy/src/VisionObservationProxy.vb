@@ -53,11 +53,26 @@ Public Class VisionObservationProxy
           sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
           sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
           sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-          LocalDatabase.ExecuteLocalSQL(sb.ToString)
+          Dim csrc = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+          If Not csrc.Success Then
+            screc.Success = False
+            screc.ErrorContext = csrc.ErrorContext
+            Return screc
+          End If
           If sorc.ReplyObject = -1 Then
-            LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & cDatabaseTable & "'," & cTableVersionNumber & ")")
+            csrc = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & cDatabaseTable & "'," & cTableVersionNumber & ")")
+            If Not csrc.Success Then
+              screc.Success = False
+              screc.ErrorContext = csrc.ErrorContext
+              Return screc
+            End If
           Else
-            LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & cTableVersionNumber & " where TableName = '" & cDatabaseTable & "'")
+            csrc = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & cTableVersionNumber & " where TableName = '" & cDatabaseTable & "'")
+            If Not csrc.Success Then
+              screc.Success = False
+              screc.ErrorContext = csrc.ErrorContext
+              Return screc
+            End If
           End If
           screc.ReplyObject = False
         End If
@@ -167,7 +182,7 @@ Public Class VisionObservationProxy
                         VisionObservationUpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                       Else
                         VisionObservationUpdateSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                        VisionObservationUpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", syncVisionObservationModel.LastSyncDateTime)
+                        VisionObservationUpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncVisionObservationModel.LastSyncDateTime))
                       End If
                       Await VisionObservationUpdateSQL.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -186,7 +201,7 @@ Public Class VisionObservationProxy
                         VisionObservationInsertSQL.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         VisionObservationInsertSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                       Else
-                        VisionObservationInsertSQL.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                        VisionObservationInsertSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         VisionObservationInsertSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncVisionObservationModel.LastSyncDateTime))
                       End If
                       Await VisionObservationInsertSQL.ExecuteNonQueryAsync
