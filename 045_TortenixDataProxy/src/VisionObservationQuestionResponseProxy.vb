@@ -55,7 +55,7 @@ Public Class VisionObservationQuestionResponseProxy
                     If src.Success = False Then
                         rc.Success = False
                         rc.ErrorContext = src.ErrorContext
-                        Return src
+                        Return rc
                     End If
                 End If
                 Dim sql As New StringBuilder
@@ -68,24 +68,54 @@ Public Class VisionObservationQuestionResponseProxy
                 sql.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                Dim csrc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If csrc.Success = False Then
+                    rc.Success = False
+                    rc.ErrorContext = csrc.ErrorContext
+                    Return rc
+                End If
                 sql = New StringBuilder
                 sql.AppendLine("CREATE INDEX " & tn & "_VisionObservationCategoryResponse On " & tn & " (VisionObservationCategoryResponse)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                csrc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If csrc.Success = False Then
+                    rc.Success = False
+                    rc.ErrorContext = csrc.ErrorContext
+                    Return rc
+                End If
                 sql = New StringBuilder
                 sql.AppendLine("CREATE INDEX " & tn & "_VisionObservationQuestion On " & tn & " (VisionObservationQuestion)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                csrc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If csrc.Success = False Then
+                    rc.Success = False
+                    rc.ErrorContext = csrc.ErrorContext
+                    Return rc
+                End If
 
                 sql = New StringBuilder
                 sql.AppendLine("CREATE INDEX " & tn & "_VisionObservationCategoryResponseVisionObservationQuestion On " & tn & " (VisionObservationCategoryResponse,VisionObservationQuestion)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                csrc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If csrc.Success = False Then
+                    rc.Success = False
+                    rc.ErrorContext = csrc.ErrorContext
+                    Return rc
+                End If
 
                 ' A stored version of -1 gets a new tblSyncTables row; any other value updates the
                 ' existing row.
                 If rc1.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tn & "',1)")
+                    csrc = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tn & "',1)")
+                    If csrc.Success = False Then
+                        rc.Success = False
+                        rc.ErrorContext = csrc.ErrorContext
+                        Return rc
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & tn & "'")
+                    csrc = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & tn & "'")
+                    If csrc.Success = False Then
+                        rc.Success = False
+                        rc.ErrorContext = csrc.ErrorContext
+                        Return rc
+                    End If
                 End If
                 ' False tells the caller the table was just created empty. GetToSyncAsync passes
                 ' this flag on to the server fetch.
@@ -282,7 +312,7 @@ Public Class VisionObservationQuestionResponseProxy
 
                         Else
                             UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", syncVisionObservationQuestionResponseModel.LastSyncDateTime)
+                            UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncVisionObservationQuestionResponseModel.LastSyncDateTime))
 
                         End If
 
@@ -315,7 +345,7 @@ Public Class VisionObservationQuestionResponseProxy
                             InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
 
                         Else
-                            InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                            InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncVisionObservationQuestionResponseModel.LastSyncDateTime))
 
                         End If
