@@ -53,7 +53,7 @@ Public Class VisionObservationSectionProxy
                     If DropTableResult.Success = False Then
                         result.Success = False
                         result.ErrorContext = DropTableResult.ErrorContext
-                        Return DropTableResult
+                        Return result
                     End If
                 End If
 
@@ -72,18 +72,38 @@ Public Class VisionObservationSectionProxy
                 CreateScript.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 CreateScript.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 CreateScript.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(CreateScript.ToString)
+                Dim CreateTableResult = LocalDatabase.ExecuteLocalSQL(CreateScript.ToString)
+                If CreateTableResult.Success = False Then
+                    result.Success = False
+                    result.ErrorContext = CreateTableResult.ErrorContext
+                    Return result
+                End If
 
                 CreateScript = New System.Text.StringBuilder
                 ' This index serves the lookups that filter by VisionObservation.
                 CreateScript.AppendLine("CREATE INDEX " & ObjectName & "_VisionObservation On " & ObjectName & " (VisionObservation)")
-                LocalDatabase.ExecuteLocalSQL(CreateScript.ToString)
+                CreateTableResult = LocalDatabase.ExecuteLocalSQL(CreateScript.ToString)
+                If CreateTableResult.Success = False Then
+                    result.Success = False
+                    result.ErrorContext = CreateTableResult.ErrorContext
+                    Return result
+                End If
 
                 'Now add any initial data
                 If ObjectVersionNoResult.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ObjectName & "',2)")
+                    CreateTableResult = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ObjectName & "',2)")
+                    If CreateTableResult.Success = False Then
+                        result.Success = False
+                        result.ErrorContext = CreateTableResult.ErrorContext
+                        Return result
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & ObjectName & "'")
+                    CreateTableResult = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=2 where TableName = '" & ObjectName & "'")
+                    If CreateTableResult.Success = False Then
+                        result.Success = False
+                        result.ErrorContext = CreateTableResult.ErrorContext
+                        Return result
+                    End If
                 End If
                 ' False tells callers the table has just been created empty. It is passed on as
                 ' the second argument of GetToSyncAsync.
@@ -91,7 +111,7 @@ Public Class VisionObservationSectionProxy
             End If
 
             ' This is reached only when no step above returned early, so a failed version read,
-            ' existence check or drop leaves the name unlisted and the next call checks again.
+            ' existence check, drop or create leaves the name unlisted and the next call checks again.
             ' Once the name is listed, later calls skip every check.
             LocalDatabase.ValidatedObjectList.Add(ObjectName & "")
 
@@ -273,7 +293,7 @@ Public Class VisionObservationSectionProxy
                             UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", syncVisionObservationSectionModel.LastSyncDateTime)
+                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncVisionObservationSectionModel.LastSyncDateTime))
                         End If
                         Await UpdateCommand.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -296,7 +316,7 @@ Public Class VisionObservationSectionProxy
                             InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
+                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncVisionObservationSectionModel.LastSyncDateTime))
                         End If
                         Await InsertCommand.ExecuteNonQueryAsync
