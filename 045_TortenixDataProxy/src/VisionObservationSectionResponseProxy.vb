@@ -57,7 +57,7 @@ Public Class VisionObservationSectionResponseProxy
                     If SR.Success = False Then
                         srv.Success = False
                         srv.ErrorContext = SR.ErrorContext
-                        Return SR
+                        Return srv
                     End If
                 End If
                 Dim txt As StringBuilder
@@ -74,22 +74,47 @@ Public Class VisionObservationSectionResponseProxy
                 txt.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 txt.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 txt.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(txt.ToString)
+                Dim CR = LocalDatabase.ExecuteLocalSQL(txt.ToString)
+                If CR.Success = False Then
+                    srv.Success = False
+                    srv.ErrorContext = CR.ErrorContext
+                    Return srv
+                End If
                 txt = New StringBuilder
                 ' These indexes serve the lookups by VisionAssignmentItem and by
                 ' VisionObservationSection.
                 txt.AppendLine("CREATE INDEX " & LocalDatabaseTable & "_VisionAssignmentItem On " & LocalDatabaseTable & " (VisionAssignmentItem)")
-                LocalDatabase.ExecuteLocalSQL(txt.ToString)
+                CR = LocalDatabase.ExecuteLocalSQL(txt.ToString)
+                If CR.Success = False Then
+                    srv.Success = False
+                    srv.ErrorContext = CR.ErrorContext
+                    Return srv
+                End If
                 txt = New StringBuilder
                 txt.AppendLine("CREATE INDEX " & LocalDatabaseTable & "_VisionObservationSection On " & LocalDatabaseTable & " (VisionObservationSection)")
-                LocalDatabase.ExecuteLocalSQL(txt.ToString)
+                CR = LocalDatabase.ExecuteLocalSQL(txt.ToString)
+                If CR.Success = False Then
+                    srv.Success = False
+                    srv.ErrorContext = CR.ErrorContext
+                    Return srv
+                End If
                 ' A version of -1 is treated as no tblSyncTables entry for this table, so one is
                 ' inserted. Any other value updates the existing entry. The literal 1 in both
                 ' statements must match cVersionNo.
                 If VersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalDatabaseTable & "',1)")
+                    CR = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalDatabaseTable & "',1)")
+                    If CR.Success = False Then
+                        srv.Success = False
+                        srv.ErrorContext = CR.ErrorContext
+                        Return srv
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & LocalDatabaseTable & "'")
+                    CR = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & LocalDatabaseTable & "'")
+                    If CR.Success = False Then
+                        srv.Success = False
+                        srv.ErrorContext = CR.ErrorContext
+                        Return srv
+                    End If
                 End If
                 ' False tells callers that the table was just created or rebuilt. True means it
                 ' was already valid. Sync reads pass this flag on to GetToSyncAsync.
@@ -307,7 +332,7 @@ Public Class VisionObservationSectionResponseProxy
                                 UpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             Else
                                 UpdateSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                                UpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
+                                UpdateSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Model.LastSyncDateTime))
                             End If
                             Await UpdateSQL.ExecuteNonQueryAsync
                         Catch ex As Exception
@@ -328,7 +353,7 @@ Public Class VisionObservationSectionResponseProxy
                                 InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             Else
-                                InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                InsertSQL.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                                 InsertSQL.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Model.LastSyncDateTime))
                             End If
                             Await InsertSQL.ExecuteNonQueryAsync
