@@ -38,7 +38,7 @@ Public Class VisionPeriodProxy
                     If Not dropr.Success Then
                         ret.Success = dropr.Success
                         ret.ErrorContext = dropr.ErrorContext
-                        Return dropr
+                        Return ret
                     End If
                 End If
                 Dim sb As New StringBuilder
@@ -53,11 +53,26 @@ Public Class VisionPeriodProxy
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim creater = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not creater.Success Then
+                    ret.Success = creater.Success
+                    ret.ErrorContext = creater.ErrorContext
+                    Return ret
+                End If
                 If LocalObjectVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'" & ",1" & ")")
+                    creater = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'" & ",1" & ")")
+                    If Not creater.Success Then
+                        ret.Success = creater.Success
+                        ret.ErrorContext = creater.ErrorContext
+                        Return ret
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                    creater = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                    If Not creater.Success Then
+                        ret.Success = creater.Success
+                        ret.ErrorContext = creater.ErrorContext
+                        Return ret
+                    End If
                 End If
                 ret.ReplyObject = False
             End If
@@ -179,7 +194,7 @@ Public Class VisionPeriodProxy
                                             UpdateObject.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                                         Else
                                             UpdateObject.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                                            UpdateObject.Parameters.AddWithValue("@LastSyncDateTime", row.LastSyncDateTime)
+                                            UpdateObject.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", row.LastSyncDateTime))
                                         End If
                                         Await UpdateObject.ExecuteNonQueryAsync
                                     Catch ex As Exception
@@ -201,7 +216,7 @@ Public Class VisionPeriodProxy
                                             InsertObject.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                             InsertObject.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                                         Else
-                                            InsertObject.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                            InsertObject.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                                             InsertObject.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", row.LastSyncDateTime))
                                         End If
                                         Await InsertObject.ExecuteNonQueryAsync
