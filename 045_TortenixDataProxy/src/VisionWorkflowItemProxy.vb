@@ -53,7 +53,7 @@ Public Class VisionWorkflowItemProxy
                     If (SRC.Success = False) Then
                         SORC.Success = False
                         SORC.ErrorContext = SRC.ErrorContext
-                        Return SRC
+                        Return SORC
                     End If
                 End If
                 Dim sqlCommand As New StringBuilder
@@ -80,24 +80,54 @@ Public Class VisionWorkflowItemProxy
                 sqlCommand.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sqlCommand.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sqlCommand.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sqlCommand.ToString)
+                Dim CSRC = LocalDatabase.ExecuteLocalSQL(sqlCommand.ToString)
+                If (CSRC.Success = False) Then
+                    SORC.Success = False
+                    SORC.ErrorContext = CSRC.ErrorContext
+                    Return SORC
+                End If
                 sqlCommand = New StringBuilder
                 ' These three indexes serve the ByVisionWorkflow, ByTortenixForm and
                 ' ByVisionObservation lookups.
                 sqlCommand.AppendLine("CREATE INDEX " & TableName & "_VisionWorkflow On " & TableName & " (VisionWorkflow)")
-                LocalDatabase.ExecuteLocalSQL(sqlCommand.ToString)
+                CSRC = LocalDatabase.ExecuteLocalSQL(sqlCommand.ToString)
+                If (CSRC.Success = False) Then
+                    SORC.Success = False
+                    SORC.ErrorContext = CSRC.ErrorContext
+                    Return SORC
+                End If
                 sqlCommand = New StringBuilder
                 sqlCommand.AppendLine("CREATE INDEX " & TableName & "_TortenixForm On " & TableName & " (TortenixForm)")
-                LocalDatabase.ExecuteLocalSQL(sqlCommand.ToString)
+                CSRC = LocalDatabase.ExecuteLocalSQL(sqlCommand.ToString)
+                If (CSRC.Success = False) Then
+                    SORC.Success = False
+                    SORC.ErrorContext = CSRC.ErrorContext
+                    Return SORC
+                End If
                 sqlCommand = New StringBuilder
                 sqlCommand.AppendLine("CREATE INDEX " & TableName & "_VisionObservation On " & TableName & " (VisionObservation)")
-                LocalDatabase.ExecuteLocalSQL(sqlCommand.ToString)
+                CSRC = LocalDatabase.ExecuteLocalSQL(sqlCommand.ToString)
+                If (CSRC.Success = False) Then
+                    SORC.Success = False
+                    SORC.ErrorContext = CSRC.ErrorContext
+                    Return SORC
+                End If
                 ' A version of -1 is treated as no tblSyncTables row yet, so a row is inserted.
                 ' Any other value updates the existing row to 1.
                 If (LocalObjectVersionNoSORC.ReplyObject = -1) Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                    CSRC = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                    If (CSRC.Success = False) Then
+                        SORC.Success = False
+                        SORC.ErrorContext = CSRC.ErrorContext
+                        Return SORC
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                    CSRC = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                    If (CSRC.Success = False) Then
+                        SORC.Success = False
+                        SORC.ErrorContext = CSRC.ErrorContext
+                        Return SORC
+                    End If
                 End If
                 ' False tells callers the table was just created and is empty.
                 ' GetVisionWorkflowItemToSyncAsync passes this on to GetToSyncAsync.
@@ -300,7 +330,7 @@ Public Class VisionWorkflowItemProxy
                                 ' Not in sync: stamp the local modification time and keep the
                                 ' model's own LastSyncDateTime.
                                 updateCMD.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-                                updateCMD.Parameters.AddWithValue("@LastSyncDateTime", mdl.LastSyncDateTime)
+                                updateCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{mdl.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                             End If
                             Await updateCMD.ExecuteNonQueryAsync
                         Catch ex As Exception
@@ -331,7 +361,7 @@ Public Class VisionWorkflowItemProxy
                                 insertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                 insertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                             Else
-                                insertCMD.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                                insertCMD.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                                 insertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{mdl.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                             End If
                             Await insertCMD.ExecuteNonQueryAsync
