@@ -36,7 +36,7 @@ Public Sub New()
           If drc.Success = False Then
             sc.Success = False
             sc.ErrorContext = drc.ErrorContext
-            Return CType(drc, ServerObjectReplyContext(Of Boolean))
+            Return sc
           End If
         End If
 
@@ -49,11 +49,26 @@ Public Sub New()
         VisionWorkflowSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         VisionWorkflowSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         VisionWorkflowSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        LocalDatabase.ExecuteLocalSQL(VisionWorkflowSQL.ToString)
+        Dim crc = LocalDatabase.ExecuteLocalSQL(VisionWorkflowSQL.ToString)
+        If crc.Success = False Then
+          sc.Success = False
+          sc.ErrorContext = crc.ErrorContext
+          Return sc
+        End If
         If rc.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & VisionWorkflowTableName & "'," & VisionWorkflowTableVersion & ")")
+          crc = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & VisionWorkflowTableName & "'," & VisionWorkflowTableVersion & ")")
+          If crc.Success = False Then
+            sc.Success = False
+            sc.ErrorContext = crc.ErrorContext
+            Return sc
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & VisionWorkflowTableVersion & " where TableName = '" & VisionWorkflowTableName & "'")
+          crc = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & VisionWorkflowTableVersion & " where TableName = '" & VisionWorkflowTableName & "'")
+          If crc.Success = False Then
+            sc.Success = False
+            sc.ErrorContext = crc.ErrorContext
+            Return sc
+          End If
         End If
         sc.ReplyObject = False
       End If
@@ -162,7 +177,7 @@ Public Sub New()
               scmdupdate.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
             Else
               scmdupdate.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-              scmdupdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+              scmdupdate.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm}")
             End If
             Await scmdupdate.ExecuteNonQueryAsync()
           Catch ex As Exception
@@ -181,7 +196,7 @@ Public Sub New()
               scmdinsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
               scmdinsert.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
             Else
-              scmdinsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+              scmdinsert.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
               scmdinsert.Parameters.AddWithValue("@LastSyncDateTime", $"{m.LastSyncDateTime:yyyy-MM-dd HH:mm}")
             End If
             Await scmdinsert.ExecuteNonQueryAsync()
