@@ -42,7 +42,7 @@ Public Class WardProxy
                     If Not dropReturn.Success Then
                         toReturn.Success = False
                         toReturn.ErrorContext = dropReturn.ErrorContext
-                        Return dropReturn
+                        Return toReturn
                     End If
                 End If
                 'Build table
@@ -55,16 +55,36 @@ Public Class WardProxy
                 sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim createReturn = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not createReturn.Success Then
+                    toReturn.Success = False
+                    toReturn.ErrorContext = createReturn.ErrorContext
+                    Return toReturn
+                End If
                 'Create indexes
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & tableName & "_LocalAuthority On " & tableName & " (LocalAuthority)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                createReturn = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not createReturn.Success Then
+                    toReturn.Success = False
+                    toReturn.ErrorContext = createReturn.ErrorContext
+                    Return toReturn
+                End If
                 'Insert or Update the tblSyncTables
                 If vnReturn.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tableName & "'," & CurrentVersionNo.ToString & ")")
+                    createReturn = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tableName & "'," & CurrentVersionNo.ToString & ")")
+                    If Not createReturn.Success Then
+                        toReturn.Success = False
+                        toReturn.ErrorContext = createReturn.ErrorContext
+                        Return toReturn
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersionNo.ToString & " where TableName = '" & tableName & "'")
+                    createReturn = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersionNo.ToString & " where TableName = '" & tableName & "'")
+                    If Not createReturn.Success Then
+                        toReturn.Success = False
+                        toReturn.ErrorContext = createReturn.ErrorContext
+                        Return toReturn
+                    End If
                 End If
                 'Set return value that table was reconstructed
                 toReturn.ReplyObject = False
@@ -211,7 +231,7 @@ Public Class WardProxy
                         updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                     Else
                         updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                        updateCmd.Parameters.AddWithValue("@LastSyncDateTime", syncWardModel.LastSyncDateTime)
+                        updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncWardModel.LastSyncDateTime))
                     End If
                     Try
                         Await updateCmd.ExecuteNonQueryAsync()
@@ -232,7 +252,7 @@ Public Class WardProxy
                         insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                     Else
-                        insertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
+                        insertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncWardModel.LastSyncDateTime))
                     End If
                     Try
