@@ -26,7 +26,7 @@ Partial Public Class ActivityLevelProxy
                     If _Reply1.Success = False Then
                         _Reply.Success = False
                         _Reply.ErrorContext = _Reply1.ErrorContext
-                        Return _Reply1
+                        Return _Reply
                     End If
                 End If
                 Dim sSQL = New Text.StringBuilder
