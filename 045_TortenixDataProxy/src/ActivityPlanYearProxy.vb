@@ -62,7 +62,7 @@ Public Class ActivityPlanYearProxy
                     If Not ExecutionContext.Success Then
                         ReturnContext.Success = False
                         ReturnContext.ErrorContext = ExecutionContext.ErrorContext
-                        Return ExecutionContext
+                        Return ReturnContext
                     End If
                 End If
                 Dim sb As New System.Text.StringBuilder
@@ -83,28 +83,63 @@ Public Class ActivityPlanYearProxy
                 sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                ExecutionContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not ExecutionContext.Success Then
+                    ReturnContext.Success = False
+                    ReturnContext.ErrorContext = ExecutionContext.ErrorContext
+                    Return ReturnContext
+                End If
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & TableName & "_AcademicYear On " & TableName & " (AcademicYear)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                ExecutionContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not ExecutionContext.Success Then
+                    ReturnContext.Success = False
+                    ReturnContext.ErrorContext = ExecutionContext.ErrorContext
+                    Return ReturnContext
+                End If
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & TableName & "_ActivityPlan On " & TableName & " (ActivityPlan)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                ExecutionContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not ExecutionContext.Success Then
+                    ReturnContext.Success = False
+                    ReturnContext.ErrorContext = ExecutionContext.ErrorContext
+                    Return ReturnContext
+                End If
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & TableName & "_ActivityRate On " & TableName & " (ActivityRate)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                ExecutionContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not ExecutionContext.Success Then
+                    ReturnContext.Success = False
+                    ReturnContext.ErrorContext = ExecutionContext.ErrorContext
+                    Return ReturnContext
+                End If
                 sb = New System.Text.StringBuilder
                 ' This composite index backs the lookup that filters on ActivityPlan and
                 ' ActivityPlanYear together.
                 sb.AppendLine("CREATE INDEX " & TableName & "_ActivityPlanActivityPlanYear On " & TableName & " (ActivityPlan,ActivityPlanYear)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                ExecutionContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not ExecutionContext.Success Then
+                    ReturnContext.Success = False
+                    ReturnContext.ErrorContext = ExecutionContext.ErrorContext
+                    Return ReturnContext
+                End If
                 ' A version of -1 is taken to mean tblSyncTables has no row for this table yet, so
                 ' one is inserted. Any other value means a row exists and its VersionNo is updated
                 ' to DesiredVersion.
                 If CurrentVersion = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & DesiredVersion.ToString & ")")
+                    ExecutionContext = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & DesiredVersion.ToString & ")")
+                    If Not ExecutionContext.Success Then
+                        ReturnContext.Success = False
+                        ReturnContext.ErrorContext = ExecutionContext.ErrorContext
+                        Return ReturnContext
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & DesiredVersion.ToString & " where TableName = '" & TableName & "'")
+                    ExecutionContext = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & DesiredVersion.ToString & " where TableName = '" & TableName & "'")
+                    If Not ExecutionContext.Success Then
+                        ReturnContext.Success = False
+                        ReturnContext.ErrorContext = ExecutionContext.ErrorContext
+                        Return ReturnContext
+                    End If
                 End If
                 ' False tells the caller the table was just created and holds no rows.
                 ' GetToSyncAsync passes this flag on to GetToSyncAsync in the base class. A table
@@ -327,7 +362,7 @@ Public Class ActivityPlanYearProxy
                         updateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         ' The Date is passed unformatted here. The insert branch below formats the
                         ' same value to minutes.
-                        updateCommand.Parameters.AddWithValue("@LastSyncDateTime", model.LastSyncDateTime)
+                        updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", model.LastSyncDateTime))
                     End If
                     ' A failed update is recorded, but the loop moves on to the next model.
                     ' Success stays False, and ErrorContext holds the most recent failure.
