@@ -48,7 +48,7 @@ Partial Public Class DLInvoiceLineProxy
                     If Not resp.Success Then
                         res.Success = False
                         res.ErrorContext = resp.ErrorContext
-                        Return resp
+                        Return res
                     End If
                 End If
                 Dim sql As New Text.StringBuilder
@@ -89,50 +89,120 @@ Partial Public Class DLInvoiceLineProxy
                       sql.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                       sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                       sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                Dim createResp As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createResp.Success Then
+                    res.Success = False
+                    res.ErrorContext = createResp.ErrorContext
+                    Return res
+                End If
                 sql = New Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & TableName & "_VATCode On " & TableName & " (VATCode)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createResp = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createResp.Success Then
+                    res.Success = False
+                    res.ErrorContext = createResp.ErrorContext
+                    Return res
+                End If
                 sql = New Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & TableName & "_LedgerCode On " & TableName & " (LedgerCode)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createResp = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createResp.Success Then
+                    res.Success = False
+                    res.ErrorContext = createResp.ErrorContext
+                    Return res
+                End If
                 sql = New Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & TableName & "_Bursary1 On " & TableName & " (Bursary1)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createResp = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createResp.Success Then
+                    res.Success = False
+                    res.ErrorContext = createResp.ErrorContext
+                    Return res
+                End If
                 sql = New Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & TableName & "_Bursary2 On " & TableName & " (Bursary2)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createResp = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createResp.Success Then
+                    res.Success = False
+                    res.ErrorContext = createResp.ErrorContext
+                    Return res
+                End If
                 sql = New Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & TableName & "_Remission On " & TableName & " (Remission)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createResp = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createResp.Success Then
+                    res.Success = False
+                    res.ErrorContext = createResp.ErrorContext
+                    Return res
+                End If
                 sql = New Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & TableName & "_DiscountCodeID On " & TableName & " (DiscountCodeID)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createResp = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createResp.Success Then
+                    res.Success = False
+                    res.ErrorContext = createResp.ErrorContext
+                    Return res
+                End If
                 sql = New Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & TableName & "_CreatedBy On " & TableName & " (CreatedBy)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createResp = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createResp.Success Then
+                    res.Success = False
+                    res.ErrorContext = createResp.ErrorContext
+                    Return res
+                End If
                 sql = New Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & TableName & "_AuthorisedBy On " & TableName & " (AuthorisedBy)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createResp = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createResp.Success Then
+                    res.Success = False
+                    res.ErrorContext = createResp.ErrorContext
+                    Return res
+                End If
                 sql = New Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & TableName & "_TransID On " & TableName & " (TransID)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createResp = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createResp.Success Then
+                    res.Success = False
+                    res.ErrorContext = createResp.ErrorContext
+                    Return res
+                End If
                 sql = New Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & TableName & "_ServiceType On " & TableName & " (ServiceType)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createResp = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createResp.Success Then
+                    res.Success = False
+                    res.ErrorContext = createResp.ErrorContext
+                    Return res
+                End If
                 sql = New Text.StringBuilder
                 ' This composite index serves filters on SourceType alone or on SourceType with
                 ' SourceID, but not on SourceID alone.
                 sql.AppendLine("CREATE INDEX " & TableName & "_SourceTypeSourceID On " & TableName & " (SourceType,SourceID)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createResp = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createResp.Success Then
+                    res.Success = False
+                    res.ErrorContext = createResp.ErrorContext
+                    Return res
+                End If
                 ' A version of -1 is treated as having no tblSyncTables row yet, so one is
                 ' inserted. Any other value updates the existing row.
                 If objver.ReplyObject = -1 Then
                     ' This positional insert needs tblSyncTables to have exactly two columns,
                     ' table name then version number.
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',11)")
+                    createResp = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',11)")
+                    If Not createResp.Success Then
+                        res.Success = False
+                        res.ErrorContext = createResp.ErrorContext
+                        Return res
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=11 where TableName = '" & TableName & "'")
+                    createResp = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=11 where TableName = '" & TableName & "'")
+                    If Not createResp.Success Then
+                        res.Success = False
+                        res.ErrorContext = createResp.ErrorContext
+                        Return res
+                    End If
                 End If
                 ' True means the existing table was kept. False tells the caller the table is new
                 ' and holds no rows.
