@@ -47,7 +47,7 @@ Public Class DataPointEventProxy
                     If Not sqlrc.Success Then
                         rc.Success = False
                         rc.ErrorContext = sqlrc.ErrorContext
-                        Return sqlrc
+                        Return rc
                     End If
                 End If
                 ' RecordDeleted is the soft-delete flag that every lookup filters on. A null
@@ -65,20 +65,45 @@ Public Class DataPointEventProxy
                 sql.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                Dim createrc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createrc.Success Then
+                    rc.Success = False
+                    rc.ErrorContext = createrc.ErrorContext
+                    Return rc
+                End If
                 sql = New StringBuilder
                 sql.AppendLine("CREATE INDEX " & TableName & "_DataPoint On " & TableName & " (DataPoint)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createrc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createrc.Success Then
+                    rc.Success = False
+                    rc.ErrorContext = createrc.ErrorContext
+                    Return rc
+                End If
                 sql = New StringBuilder
                 sql.AppendLine("CREATE INDEX " & TableName & "_ContactID On " & TableName & " (ContactID)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createrc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createrc.Success Then
+                    rc.Success = False
+                    rc.ErrorContext = createrc.ErrorContext
+                    Return rc
+                End If
                 ' A version number of -1 means tblSyncTables has no row for this table yet, so a
                 ' row is inserted. Any other value is a stale version and is updated in place.
                 ' Both paths record version 1, which must match ExpectedVersionNo above.
                 If ltvrc.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                    createrc = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                    If Not createrc.Success Then
+                        rc.Success = False
+                        rc.ErrorContext = createrc.ErrorContext
+                        Return rc
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                    createrc = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                    If Not createrc.Success Then
+                        rc.Success = False
+                        rc.ErrorContext = createrc.ErrorContext
+                        Return rc
+                    End If
                 End If
                 rc.ReplyObject = False
             End If
@@ -254,7 +279,7 @@ Public Class DataPointEventProxy
                             UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Now()))
                         Else
                             UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Now()))
-                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await UpdateCommand.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -276,7 +301,7 @@ Public Class DataPointEventProxy
                             InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Now()))
                         Else
-                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Now())
+                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Now()))
                             InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await InsertCommand.ExecuteNonQueryAsync
