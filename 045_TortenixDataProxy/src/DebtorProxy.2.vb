@@ -40,7 +40,7 @@ Partial Public Class DebtorProxy
                     If DropReply.Success = False Then
                         result.Success = False
                         result.ErrorContext = DropReply.ErrorContext
-                        Return DropReply
+                        Return result
                     End If
                 End If
                 Dim sb As New StringBuilder
@@ -63,16 +63,36 @@ Partial Public Class DebtorProxy
                 sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim CreateReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If CreateReply.Success = False Then
+                    result.Success = False
+                    result.ErrorContext = CreateReply.ErrorContext
+                    Return result
+                End If
                 sb = New StringBuilder
                 sb.AppendLine("CREATE INDEX " & TmpTableName & "_Debtor On " & TmpTableName & " (Debtor)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateReply = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If CreateReply.Success = False Then
+                    result.Success = False
+                    result.ErrorContext = CreateReply.ErrorContext
+                    Return result
+                End If
                 ' A version of -1 means tblSyncTables has no row for this object yet, so one is
                 ' inserted. Otherwise the existing row is updated.
                 If LocalVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TmpTableName & "',7)")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TmpTableName & "',7)")
+                    If CreateReply.Success = False Then
+                        result.Success = False
+                        result.ErrorContext = CreateReply.ErrorContext
+                        Return result
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=7 where TableName = '" & TmpTableName & "'")
+                    CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=7 where TableName = '" & TmpTableName & "'")
+                    If CreateReply.Success = False Then
+                        result.Success = False
+                        result.ErrorContext = CreateReply.ErrorContext
+                        Return result
+                    End If
                 End If
                 ' This tells the caller that the table is new and holds no rows.
                 result.ReplyObject = False
@@ -99,7 +119,7 @@ Partial Public Class DebtorProxy
                     If DropReply.Success = False Then
                         result.Success = False
                         result.ErrorContext = DropReply.ErrorContext
-                        Return DropReply
+                        Return result
                     End If
                 End If
                 Dim sb As New StringBuilder
@@ -337,12 +357,22 @@ Partial Public Class DebtorProxy
                 If SDR.Success = False Then
                     result.Success = False
                     result.ErrorContext = SDR.ErrorContext
-                    Return SDR
+                    Return result
                 End If
                 If LocalVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('vw_DebtorsLedger',9)")
+                    SDR = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('vw_DebtorsLedger',9)")
+                    If SDR.Success = False Then
+                        result.Success = False
+                        result.ErrorContext = SDR.ErrorContext
+                        Return result
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=9 where TableName = 'vw_DebtorsLedger'")
+                    SDR = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=9 where TableName = 'vw_DebtorsLedger'")
+                    If SDR.Success = False Then
+                        result.Success = False
+                        result.ErrorContext = SDR.ErrorContext
+                        Return result
+                    End If
                 End If
             End If
             LocalDatabase.ValidatedObjectList.Add("vw_DebtorsLedger")
