@@ -51,7 +51,7 @@ Public Class ExamBoardGradeProxy
 				If Not DropReply.Success Then
 					LocalReply.Success = False
 					LocalReply.ErrorContext = DropReply.ErrorContext
-					Return DropReply
+					Return LocalReply
 				End If
 			End If
 
@@ -65,13 +65,33 @@ Public Class ExamBoardGradeProxy
 			SB.AppendLine("  " & "[ModifiedDateTime] [datetime] NULL, " & "")
 			SB.AppendLine("  " & "[LastSyncDateTime] [datetime] NULL)" & "") 'Last Column without comma
 
-			LocalDatabase.ExecuteLocalSQL(SB.ToString())
-			LocalDatabase.ExecuteLocalSQL("CREATE INDEX " & TableName & "_ExamBoard On " & TableName & " (ExamBoard)")
+			Dim CreateReply = LocalDatabase.ExecuteLocalSQL(SB.ToString())
+			If Not CreateReply.Success Then
+				LocalReply.Success = False
+				LocalReply.ErrorContext = CreateReply.ErrorContext
+				Return LocalReply
+			End If
+			CreateReply = LocalDatabase.ExecuteLocalSQL("CREATE INDEX " & TableName & "_ExamBoard On " & TableName & " (ExamBoard)")
+			If Not CreateReply.Success Then
+				LocalReply.Success = False
+				LocalReply.ErrorContext = CreateReply.ErrorContext
+				Return LocalReply
+			End If
 			If CurrentLocalVersion = -1 Then
-				LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values (@TableName,@VersionNo)", New SqliteParameter("@TableName", TableName), New SqliteParameter("@VersionNo", SchemaVersion))
+				CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values (@TableName,@VersionNo)", New SqliteParameter("@TableName", TableName), New SqliteParameter("@VersionNo", SchemaVersion))
+				If Not CreateReply.Success Then
+					LocalReply.Success = False
+					LocalReply.ErrorContext = CreateReply.ErrorContext
+					Return LocalReply
+				End If
 			Else
 				'Updating version no for this table
-				LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=@VersionNo where TableName = @TableName", New SqliteParameter("@TableName", TableName), New SqliteParameter("@VersionNo", SchemaVersion))
+				CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=@VersionNo where TableName = @TableName", New SqliteParameter("@TableName", TableName), New SqliteParameter("@VersionNo", SchemaVersion))
+				If Not CreateReply.Success Then
+					LocalReply.Success = False
+					LocalReply.ErrorContext = CreateReply.ErrorContext
+					Return LocalReply
+				End If
 			End If
 			LocalReply.ReplyObject = False
 		End If
