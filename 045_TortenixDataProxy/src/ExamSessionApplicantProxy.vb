@@ -69,7 +69,7 @@ Partial Public Class ExamSessionApplicantProxy
                     If Not BlowAway.Success Then
                         rm.Success = False
                         rm.ErrorContext = BlowAway.ErrorContext
-                        Return BlowAway
+                        Return rm
                     End If
                 End If
 
@@ -132,7 +132,12 @@ Partial Public Class ExamSessionApplicantProxy
                 TableSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 TableSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 TableSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(TableSQL.ToString)
+                Dim CreateResult As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(TableSQL.ToString)
+                If Not CreateResult.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = CreateResult.ErrorContext
+                    Return rm
+                End If
 
                 Dim ExtraIndex As New StringBuilder
                 ' SQLite index names must be unique across the whole database, so each name is
@@ -140,71 +145,156 @@ Partial Public Class ExamSessionApplicantProxy
                 ' same indexes side by side. Dropping a table also drops its indexes, so the
                 ' rebuild never meets an old index name.
                 ExtraIndex.AppendLine($"CREATE INDEX {TableName}_PupilID On {TableName} (PupilID)")
-                LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                If Not CreateResult.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = CreateResult.ErrorContext
+                    Return rm
+                End If
 
                 ExtraIndex = New StringBuilder
                 ExtraIndex.AppendLine($"CREATE INDEX {TableName}_Subject On {TableName} (Subject)")
-                LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                If Not CreateResult.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = CreateResult.ErrorContext
+                    Return rm
+                End If
 
                 ExtraIndex = New StringBuilder
                 ExtraIndex.AppendLine($"CREATE INDEX {TableName}_DiscountCodeID On {TableName} (DiscountCodeID)")
-                LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                If Not CreateResult.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = CreateResult.ErrorContext
+                    Return rm
+                End If
 
                 ExtraIndex = New StringBuilder
                 ExtraIndex.AppendLine($"CREATE INDEX {TableName}_InterestSource On {TableName} (InterestSource)")
-                LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                If Not CreateResult.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = CreateResult.ErrorContext
+                    Return rm
+                End If
 
                 ExtraIndex = New StringBuilder
                 ExtraIndex.AppendLine($"CREATE INDEX {TableName}_LeaveReason On {TableName} (LeaveReason)")
-                LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                If Not CreateResult.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = CreateResult.ErrorContext
+                    Return rm
+                End If
 
                 ExtraIndex = New StringBuilder
                 ExtraIndex.AppendLine($"CREATE INDEX {TableName}_VATCode On {TableName} (VATCode)")
-                LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                If Not CreateResult.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = CreateResult.ErrorContext
+                    Return rm
+                End If
 
                 ExtraIndex = New StringBuilder
                 ExtraIndex.AppendLine($"CREATE INDEX {TableName}_Bursary1 On {TableName} (Bursary1)")
-                LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                If Not CreateResult.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = CreateResult.ErrorContext
+                    Return rm
+                End If
 
                 ExtraIndex = New StringBuilder
                 ExtraIndex.AppendLine($"CREATE INDEX {TableName}_Bursary2 On {TableName} (Bursary2)")
-                LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                If Not CreateResult.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = CreateResult.ErrorContext
+                    Return rm
+                End If
 
                 ExtraIndex = New StringBuilder
                 ExtraIndex.AppendLine($"CREATE INDEX {TableName}_ExamCentre On {TableName} (ExamCentre)")
-                LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                If Not CreateResult.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = CreateResult.ErrorContext
+                    Return rm
+                End If
 
                 ExtraIndex = New StringBuilder
                 ExtraIndex.AppendLine($"CREATE INDEX {TableName}_ExamBoardGrade On {TableName} (ExamBoardGrade)")
-                LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                If Not CreateResult.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = CreateResult.ErrorContext
+                    Return rm
+                End If
 
                 ExtraIndex = New StringBuilder
                 ExtraIndex.AppendLine($"CREATE INDEX {TableName}_Booker On {TableName} (Booker)")
-                LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                If Not CreateResult.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = CreateResult.ErrorContext
+                    Return rm
+                End If
 
                 ExtraIndex = New StringBuilder
                 ExtraIndex.AppendLine($"CREATE INDEX {TableName}_ExamSession On {TableName} (ExamSession)")
-                LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                If Not CreateResult.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = CreateResult.ErrorContext
+                    Return rm
+                End If
 
                 ExtraIndex = New StringBuilder
                 ExtraIndex.AppendLine($"CREATE INDEX {TableName}_AdditionalInformationForm On {TableName} (AdditionalInformationForm)")
-                LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                If Not CreateResult.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = CreateResult.ErrorContext
+                    Return rm
+                End If
 
                 ExtraIndex = New StringBuilder
                 ExtraIndex.AppendLine($"CREATE INDEX {TableName}_InvoiceTransID On {TableName} (InvoiceTransID)")
-                LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                If Not CreateResult.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = CreateResult.ErrorContext
+                    Return rm
+                End If
 
                 ExtraIndex = New StringBuilder
                 ExtraIndex.AppendLine($"CREATE INDEX {TableName}_Debtor On {TableName} (Debtor)")
-                LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(ExtraIndex.ToString)
+                If Not CreateResult.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = CreateResult.ErrorContext
+                    Return rm
+                End If
 
                 'As part of the create process update the local version number to match
                 If getVersionNo.ReplyObject = -1 Then
                     'New Table - No Version exists
-                    LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{TableName}',{iVersionNo})")
+                    CreateResult = LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{TableName}',{iVersionNo})")
+                    If Not CreateResult.Success Then
+                        rm.Success = False
+                        rm.ErrorContext = CreateResult.ErrorContext
+                        Return rm
+                    End If
                 Else
                     'Table dropped and rebuilt so version has been lost - reset the version
-                    LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={iVersionNo} where TableName = '{TableName}'")
+                    CreateResult = LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={iVersionNo} where TableName = '{TableName}'")
+                    If Not CreateResult.Success Then
+                        rm.Success = False
+                        rm.ErrorContext = CreateResult.ErrorContext
+                        Return rm
+                    End If
                 End If
                 'Set the reply object to false - indicating that we had to rebuild the table and therefore it may be empty
                 rm.ReplyObject = False
