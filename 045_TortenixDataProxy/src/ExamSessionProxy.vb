@@ -45,7 +45,7 @@ Partial Public Class ExamSessionProxy
                     If DropRVal.Success = False Then
                         RVal.Success = False
                         RVal.ErrorContext = DropRVal.ErrorContext
-                        Return DropRVal
+                        Return RVal
                     End If
                 End If
                 Dim SQL As New System.Text.StringBuilder
@@ -83,40 +83,100 @@ Partial Public Class ExamSessionProxy
                 SQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 SQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 SQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                Dim CreateRVal As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                If CreateRVal.Success = False Then
+                    RVal.Success = False
+                    RVal.ErrorContext = CreateRVal.ErrorContext
+                    Return RVal
+                End If
                 SQL = New System.Text.StringBuilder
                 SQL.AppendLine("CREATE INDEX " & LocalTableName & "_ExamSession On " & LocalTableName & " (ExamSession)")
-                LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                CreateRVal = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                If CreateRVal.Success = False Then
+                    RVal.Success = False
+                    RVal.ErrorContext = CreateRVal.ErrorContext
+                    Return RVal
+                End If
                 SQL = New System.Text.StringBuilder
                 SQL.AppendLine("CREATE INDEX " & LocalTableName & "_LedgerCode On " & LocalTableName & " (LedgerCode)")
-                LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                CreateRVal = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                If CreateRVal.Success = False Then
+                    RVal.Success = False
+                    RVal.ErrorContext = CreateRVal.ErrorContext
+                    Return RVal
+                End If
                 SQL = New System.Text.StringBuilder
                 SQL.AppendLine("CREATE INDEX " & LocalTableName & "_ExamBoard On " & LocalTableName & " (ExamBoard)")
-                LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                CreateRVal = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                If CreateRVal.Success = False Then
+                    RVal.Success = False
+                    RVal.ErrorContext = CreateRVal.ErrorContext
+                    Return RVal
+                End If
                 SQL = New System.Text.StringBuilder
                 SQL.AppendLine("CREATE INDEX " & LocalTableName & "_VATCode On " & LocalTableName & " (VATCode)")
-                LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                CreateRVal = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                If CreateRVal.Success = False Then
+                    RVal.Success = False
+                    RVal.ErrorContext = CreateRVal.ErrorContext
+                    Return RVal
+                End If
                 SQL = New System.Text.StringBuilder
                 SQL.AppendLine("CREATE INDEX " & LocalTableName & "_AdditionalInformationForm On " & LocalTableName & " (AdditionalInformationForm)")
-                LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                CreateRVal = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                If CreateRVal.Success = False Then
+                    RVal.Success = False
+                    RVal.ErrorContext = CreateRVal.ErrorContext
+                    Return RVal
+                End If
                 SQL = New System.Text.StringBuilder
                 SQL.AppendLine("CREATE INDEX " & LocalTableName & "_ActivitySection On " & LocalTableName & " (ActivitySection)")
-                LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                CreateRVal = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                If CreateRVal.Success = False Then
+                    RVal.Success = False
+                    RVal.ErrorContext = CreateRVal.ErrorContext
+                    Return RVal
+                End If
                 SQL = New System.Text.StringBuilder
                 SQL.AppendLine("CREATE INDEX " & LocalTableName & "_ActivityLevel On " & LocalTableName & " (ActivityLevel)")
-                LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                CreateRVal = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                If CreateRVal.Success = False Then
+                    RVal.Success = False
+                    RVal.ErrorContext = CreateRVal.ErrorContext
+                    Return RVal
+                End If
                 SQL = New System.Text.StringBuilder
                 SQL.AppendLine("CREATE INDEX " & LocalTableName & "_ServiceType On " & LocalTableName & " (ServiceType)")
-                LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                CreateRVal = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                If CreateRVal.Success = False Then
+                    RVal.Success = False
+                    RVal.ErrorContext = CreateRVal.ErrorContext
+                    Return RVal
+                End If
                 SQL = New System.Text.StringBuilder
                 SQL.AppendLine("CREATE INDEX " & LocalTableName & "_ExamSessionCode On " & LocalTableName & " (ExamSessionCode)")
-                LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                CreateRVal = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+                If CreateRVal.Success = False Then
+                    RVal.Success = False
+                    RVal.ErrorContext = CreateRVal.ErrorContext
+                    Return RVal
+                End If
                 ' A version of -1 is treated as having no tblSyncTables row yet, so one is
                 ' inserted. Any other value updates the existing row.
                 If VerRVal.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "',28)")
+                    CreateRVal = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "',28)")
+                    If CreateRVal.Success = False Then
+                        RVal.Success = False
+                        RVal.ErrorContext = CreateRVal.ErrorContext
+                        Return RVal
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=28 where TableName = '" & LocalTableName & "'")
+                    CreateRVal = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=28 where TableName = '" & LocalTableName & "'")
+                    If CreateRVal.Success = False Then
+                        RVal.Success = False
+                        RVal.ErrorContext = CreateRVal.ErrorContext
+                        Return RVal
+                    End If
                 End If
                 ' False tells the caller the table was just created and holds no rows. True
                 ' means it already matched version 28.
