@@ -62,7 +62,7 @@ Partial Public Class GroupMemberProxy
             If DropReply.Success = False Then
                 wContext.Success = False
                 wContext.ErrorContext = DropReply.ErrorContext
-                Return DropReply
+                Return wContext
             End If
         End If
 
@@ -93,42 +93,102 @@ Partial Public Class GroupMemberProxy
         sql.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        Dim CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If CreateReply.Success = False Then
+            wContext.Success = False
+            wContext.ErrorContext = CreateReply.ErrorContext
+            Return wContext
+        End If
 
         sql = New StringBuilder
         sql.AppendLine("CREATE INDEX " & TableName & "_AuditionApplicant On " & TableName & " (AuditionApplicant)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If CreateReply.Success = False Then
+            wContext.Success = False
+            wContext.ErrorContext = CreateReply.ErrorContext
+            Return wContext
+        End If
         sql = New StringBuilder
         sql.AppendLine("CREATE INDEX " & TableName & "_GroupID On " & TableName & " (GroupID)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If CreateReply.Success = False Then
+            wContext.Success = False
+            wContext.ErrorContext = CreateReply.ErrorContext
+            Return wContext
+        End If
         sql = New StringBuilder
         sql.AppendLine("CREATE INDEX " & TableName & "_LeaveReason On " & TableName & " (LeaveReason)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If CreateReply.Success = False Then
+            wContext.Success = False
+            wContext.ErrorContext = CreateReply.ErrorContext
+            Return wContext
+        End If
         sql = New StringBuilder
         sql.AppendLine("CREATE INDEX " & TableName & "_AdditionalInformationForm On " & TableName & " (AdditionalInformationForm)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If CreateReply.Success = False Then
+            wContext.Success = False
+            wContext.ErrorContext = CreateReply.ErrorContext
+            Return wContext
+        End If
         sql = New StringBuilder
         sql.AppendLine("CREATE INDEX " & TableName & "_PupilID On " & TableName & " (PupilID)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If CreateReply.Success = False Then
+            wContext.Success = False
+            wContext.ErrorContext = CreateReply.ErrorContext
+            Return wContext
+        End If
         sql = New StringBuilder
         sql.AppendLine("CREATE INDEX " & TableName & "_Subject On " & TableName & " (Subject)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If CreateReply.Success = False Then
+            wContext.Success = False
+            wContext.ErrorContext = CreateReply.ErrorContext
+            Return wContext
+        End If
         sql = New StringBuilder
         sql.AppendLine("CREATE INDEX " & TableName & "_Booker On " & TableName & " (Booker)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If CreateReply.Success = False Then
+            wContext.Success = False
+            wContext.ErrorContext = CreateReply.ErrorContext
+            Return wContext
+        End If
         sql = New StringBuilder
         sql.AppendLine("CREATE INDEX " & TableName & "_Debtor On " & TableName & " (Debtor)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If CreateReply.Success = False Then
+            wContext.Success = False
+            wContext.ErrorContext = CreateReply.ErrorContext
+            Return wContext
+        End If
         sql = New StringBuilder
         sql.AppendLine("CREATE INDEX " & TableName & "_InvoiceTransID On " & TableName & " (InvoiceTransID)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        CreateReply = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If CreateReply.Success = False Then
+            wContext.Success = False
+            wContext.ErrorContext = CreateReply.ErrorContext
+            Return wContext
+        End If
 
         ' A value of -1 is taken to mean tblSyncTables has no row for this table yet, so one
         ' is inserted. Any other value updates the existing row.
         If TableVersionNoReply.ReplyObject = -1 Then
-            LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & LatestVersionNo & ")")
+            CreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & LatestVersionNo & ")")
+            If CreateReply.Success = False Then
+                wContext.Success = False
+                wContext.ErrorContext = CreateReply.ErrorContext
+                Return wContext
+            End If
         Else
-            LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & LatestVersionNo & " where TableName = '" & TableName & "'")
+            CreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & LatestVersionNo & " where TableName = '" & TableName & "'")
+            If CreateReply.Success = False Then
+                wContext.Success = False
+                wContext.ErrorContext = CreateReply.ErrorContext
+                Return wContext
+            End If
         End If
         ' False tells the caller the table was just created or rebuilt. True means it was
         ' already at the latest version.
