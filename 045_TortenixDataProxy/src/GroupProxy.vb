@@ -72,7 +72,7 @@ Partial Public Class GroupProxy
                     Then
                         mReply.Success = False
                         mReply.ErrorContext = mcDrop.ErrorContext
-                        Return mcDrop
+                        Return mReply
                     End If
                 End If
 
@@ -131,73 +131,157 @@ Partial Public Class GroupProxy
                 mSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 mSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                Dim mcCreate = LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                If _
+                    mcCreate.Success = False _
+                Then
+                    mReply.Success = False
+                    mReply.ErrorContext = mcCreate.ErrorContext
+                    Return mReply
+                End If
 
                 mSQL = New System.Text.StringBuilder
 
                 mSQL.AppendLine($"CREATE INDEX {TableName}_ActivityRate On {TableName} (ActivityRate)")
 
-                LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                mcCreate = LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                If _
+                    mcCreate.Success = False _
+                Then
+                    mReply.Success = False
+                    mReply.ErrorContext = mcCreate.ErrorContext
+                    Return mReply
+                End If
 
                 mSQL = New System.Text.StringBuilder
 
                 mSQL.AppendLine($"CREATE INDEX {TableName}_TeacherID On {TableName} (TeacherID)")
 
-                LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                mcCreate = LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                If _
+                    mcCreate.Success = False _
+                Then
+                    mReply.Success = False
+                    mReply.ErrorContext = mcCreate.ErrorContext
+                    Return mReply
+                End If
 
                 mSQL = New System.Text.StringBuilder
 
                 mSQL.AppendLine($"CREATE INDEX {TableName}_ActivitySection On {TableName} (ActivitySection)")
 
-                LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                mcCreate = LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                If _
+                    mcCreate.Success = False _
+                Then
+                    mReply.Success = False
+                    mReply.ErrorContext = mcCreate.ErrorContext
+                    Return mReply
+                End If
 
                 mSQL = New System.Text.StringBuilder
 
                 mSQL.AppendLine($"CREATE INDEX {TableName}_ServiceType On {TableName} (ServiceType)")
 
-                LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                mcCreate = LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                If _
+                    mcCreate.Success = False _
+                Then
+                    mReply.Success = False
+                    mReply.ErrorContext = mcCreate.ErrorContext
+                    Return mReply
+                End If
 
                 mSQL = New System.Text.StringBuilder
 
                 mSQL.AppendLine($"CREATE INDEX {TableName}_GroupID On {TableName} (GroupID)")
 
-                LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                mcCreate = LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                If _
+                    mcCreate.Success = False _
+                Then
+                    mReply.Success = False
+                    mReply.ErrorContext = mcCreate.ErrorContext
+                    Return mReply
+                End If
 
                 mSQL = New System.Text.StringBuilder
 
                 mSQL.AppendLine($"CREATE INDEX {TableName}_ActivityLevel On {TableName} (ActivityLevel)")
 
-                LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                mcCreate = LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                If _
+                    mcCreate.Success = False _
+                Then
+                    mReply.Success = False
+                    mReply.ErrorContext = mcCreate.ErrorContext
+                    Return mReply
+                End If
 
                 mSQL = New System.Text.StringBuilder
 
                 mSQL.AppendLine($"CREATE INDEX {TableName}_CentreID On {TableName} (CentreID)")
 
-                LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                mcCreate = LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                If _
+                    mcCreate.Success = False _
+                Then
+                    mReply.Success = False
+                    mReply.ErrorContext = mcCreate.ErrorContext
+                    Return mReply
+                End If
 
                 mSQL = New System.Text.StringBuilder
 
                 mSQL.AppendLine($"CREATE INDEX {TableName}_Department On {TableName} (Department)")
 
-                LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                mcCreate = LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                If _
+                    mcCreate.Success = False _
+                Then
+                    mReply.Success = False
+                    mReply.ErrorContext = mcCreate.ErrorContext
+                    Return mReply
+                End If
 
                 mSQL = New System.Text.StringBuilder
 
                 mSQL.AppendLine($"CREATE INDEX {TableName}_Genre On {TableName} (Genre)")
 
-                LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                mcCreate = LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                If _
+                    mcCreate.Success = False _
+                Then
+                    mReply.Success = False
+                    mReply.ErrorContext = mcCreate.ErrorContext
+                    Return mReply
+                End If
 
                 mSQL = New System.Text.StringBuilder
 
                 mSQL.AppendLine($"CREATE INDEX {TableName}_LedgerCode On {TableName} (LedgerCode)")
 
-                LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                mcCreate = LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                If _
+                    mcCreate.Success = False _
+                Then
+                    mReply.Success = False
+                    mReply.ErrorContext = mcCreate.ErrorContext
+                    Return mReply
+                End If
 
                 mSQL = New System.Text.StringBuilder
 
                 mSQL.AppendLine($"CREATE INDEX {TableName}_VATCode On {TableName} (VATCode)")
 
-                LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                mcCreate = LocalDatabase.ExecuteLocalSQL(mSQL.ToString)
+                If _
+                    mcCreate.Success = False _
+                Then
+                    mReply.Success = False
+                    mReply.ErrorContext = mcCreate.ErrorContext
+                    Return mReply
+                End If
 
                 ' A version of -1 means tblSyncTables has no row for this table yet, so one is
                 ' inserted. Otherwise the existing row is updated.
@@ -205,9 +289,23 @@ Partial Public Class GroupProxy
                     mcLocalVersion.ReplyObject = -1 _
                 Then
                     ' Values are positional: table name first, then version number.
-                    LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{TableName}',{VersionNo})")
+                    mcCreate = LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{TableName}',{VersionNo})")
+                    If _
+                        mcCreate.Success = False _
+                    Then
+                        mReply.Success = False
+                        mReply.ErrorContext = mcCreate.ErrorContext
+                        Return mReply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={VersionNo} where TableName = '{TableName}'")
+                    mcCreate = LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={VersionNo} where TableName = '{TableName}'")
+                    If _
+                        mcCreate.Success = False _
+                    Then
+                        mReply.Success = False
+                        mReply.ErrorContext = mcCreate.ErrorContext
+                        Return mReply
+                    End If
                 End If
 
                 mReply.ReplyObject = False
