@@ -57,7 +57,7 @@ Public Class HireBillingProxy
                 If LocalResult.Success = False Then
                     src.Success = LocalResult.Success
                     src.ErrorContext = LocalResult.ErrorContext
-                    Return LocalResult
+                    Return src
                 End If
             End If
 
@@ -83,37 +83,82 @@ Public Class HireBillingProxy
             sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            LocalResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If LocalResult.Success = False Then
+                src.Success = LocalResult.Success
+                src.ErrorContext = LocalResult.ErrorContext
+                Return src
+            End If
 
             sb = New StringBuilder()
             sb.AppendLine("CREATE INDEX " & ObjectName & "_HireID On " & ObjectName & " (HireID)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            LocalResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If LocalResult.Success = False Then
+                src.Success = LocalResult.Success
+                src.ErrorContext = LocalResult.ErrorContext
+                Return src
+            End If
 
             sb = New StringBuilder()
             sb.AppendLine("CREATE INDEX " & ObjectName & "_AcademicYear On " & ObjectName & " (AcademicYear)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            LocalResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If LocalResult.Success = False Then
+                src.Success = LocalResult.Success
+                src.ErrorContext = LocalResult.ErrorContext
+                Return src
+            End If
 
             sb = New StringBuilder()
             sb.AppendLine("CREATE INDEX " & ObjectName & "_Bursary1 On " & ObjectName & " (Bursary1)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            LocalResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If LocalResult.Success = False Then
+                src.Success = LocalResult.Success
+                src.ErrorContext = LocalResult.ErrorContext
+                Return src
+            End If
 
             sb = New StringBuilder()
             sb.AppendLine("CREATE INDEX " & ObjectName & "_Bursary2 On " & ObjectName & " (Bursary2)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            LocalResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If LocalResult.Success = False Then
+                src.Success = LocalResult.Success
+                src.ErrorContext = LocalResult.ErrorContext
+                Return src
+            End If
 
             sb = New StringBuilder()
             sb.AppendLine("CREATE INDEX " & ObjectName & "_Remission On " & ObjectName & " (Remission)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            LocalResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If LocalResult.Success = False Then
+                src.Success = LocalResult.Success
+                src.ErrorContext = LocalResult.ErrorContext
+                Return src
+            End If
 
             sb = New StringBuilder()
             sb.AppendLine("CREATE INDEX " & ObjectName & "_Package On " & ObjectName & " (Package)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            LocalResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If LocalResult.Success = False Then
+                src.Success = LocalResult.Success
+                src.ErrorContext = LocalResult.ErrorContext
+                Return src
+            End If
 
             If rc.ReplyObject = -1 Then
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ObjectName & "'," & LatestVersion & ")")
+                LocalResult = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ObjectName & "'," & LatestVersion & ")")
+                If LocalResult.Success = False Then
+                    src.Success = LocalResult.Success
+                    src.ErrorContext = LocalResult.ErrorContext
+                    Return src
+                End If
 
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & LatestVersion & " where TableName = '" & ObjectName & "'")
+                LocalResult = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & LatestVersion & " where TableName = '" & ObjectName & "'")
+                If LocalResult.Success = False Then
+                    src.Success = LocalResult.Success
+                    src.ErrorContext = LocalResult.ErrorContext
+                    Return src
+                End If
             End If
 
             src.ReplyObject = False
@@ -421,11 +466,11 @@ inner join tblDLInvoice on tblDLInvoice.TransID=tblDLInvoiceLine.TransID", UseMa
                         If RecordInSync = True Then
                             'DON'T touch the Modified DateTime
                             cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             'Update the modified datetime as a Change has been detected
-                            cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
-                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                            cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
+                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await cmdUpdate.ExecuteNonQueryAsync
                     Catch ex As Exception
@@ -476,11 +521,11 @@ inner join tblDLInvoice on tblDLInvoice.TransID=tblDLInvoiceLine.TransID", UseMa
                         If RecordInSync = True Then
                             'DON'T touch the Modified DateTime
                             cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+                            cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             'Update the modified datetime as a Change has been detected
-                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
-                            cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", m.LastSyncDateTime))
+                            cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
+                            cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await cmdInsert.ExecuteNonQueryAsync
                     Catch ex As Exception
