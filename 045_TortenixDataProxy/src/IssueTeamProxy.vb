@@ -31,7 +31,7 @@ Public Class IssueTeamProxy
 					If srDropTable.Success = False Then
 						oRet.Success = False
 						oRet.ErrorContext = srDropTable.ErrorContext
-						Return srDropTable
+						Return oRet
 					End If
 				End If
 				Dim sbSQL As New StringBuilder
@@ -43,13 +43,28 @@ Public Class IssueTeamProxy
 				sbSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
 				sbSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
 				sbSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-				LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+				Dim srCreateTable As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+				If srCreateTable.Success = False Then
+					oRet.Success = False
+					oRet.ErrorContext = srCreateTable.ErrorContext
+					Return oRet
+				End If
 
 				If srcVersionNo.ReplyObject = -1 Then
 					' Record does not exist yet.
-					LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sTableName & "',1)")
+					srCreateTable = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sTableName & "',1)")
+					If srCreateTable.Success = False Then
+						oRet.Success = False
+						oRet.ErrorContext = srCreateTable.ErrorContext
+						Return oRet
+					End If
 				Else
-					LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & sTableName & "'")
+					srCreateTable = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & sTableName & "'")
+					If srCreateTable.Success = False Then
+						oRet.Success = False
+						oRet.ErrorContext = srCreateTable.ErrorContext
+						Return oRet
+					End If
 				End If
 
 				oRet.ReplyObject = False
@@ -195,9 +210,9 @@ Public Class IssueTeamProxy
 					dbUpdCmd.Parameters.AddWithValue("@Archive", IssueTeamModel.Archive)
 					If RecordInSync Then
 						dbUpdCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-						dbUpdCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:MM}")
+						dbUpdCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
 					Else
-						dbUpdCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:MM}")
+						dbUpdCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
 						dbUpdCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{IssueTeamModel.LastSyncDateTime}")
 					End If
 					Try
@@ -215,10 +230,10 @@ Public Class IssueTeamProxy
 					dbInsCmd.Parameters.AddWithValue("@Archive", IssueTeamModel.Archive)
 					If RecordInSync Then
 						dbInsCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-						dbInsCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{ Date.Now:yyyy-MM-dd HH:MM}")
+						dbInsCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{ Date.Now:yyyy-MM-dd HH:mm}")
 					Else
-						dbInsCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
-						dbInsCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{ IssueTeamModel.LastSyncDateTime:yyyy-MM-dd HH:MM}")
+						dbInsCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
+						dbInsCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{ IssueTeamModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
 					End If
 					Try
 						Await dbInsCmd.ExecuteNonQueryAsync.ConfigureAwait(False)
