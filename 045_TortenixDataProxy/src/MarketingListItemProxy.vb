@@ -55,7 +55,7 @@ Public Class MarketingListItemProxy
                     If rtnDrop.Success = False Then
                         rtn.Success = False
                         rtn.ErrorContext = rtnDrop.ErrorContext
-                        Return rtnDrop
+                        Return rtn
                     End If
                 End If
 
@@ -69,26 +69,51 @@ Public Class MarketingListItemProxy
                 sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString())
+                Dim rtnCreate As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString())
+                If rtnCreate.Success = False Then
+                    rtn.Success = False
+                    rtn.ErrorContext = rtnCreate.ErrorContext
+                    Return rtn
+                End If
 
                 sb = New StringBuilder
                 ' This index backs MarketingListItemLookupByContactIDAsync.
                 sb.AppendLine("CREATE INDEX " & LocalTableName & "_ContactID On " & LocalTableName & " (ContactID)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString())
+                rtnCreate = LocalDatabase.ExecuteLocalSQL(sb.ToString())
+                If rtnCreate.Success = False Then
+                    rtn.Success = False
+                    rtn.ErrorContext = rtnCreate.ErrorContext
+                    Return rtn
+                End If
 
 
                 sb = New StringBuilder
                 ' This index backs MarketingListItemLookupByMarketingListAsync.
                 sb.AppendLine("CREATE INDEX " & LocalTableName & "_MarketingList On " & LocalTableName & " (MarketingList)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString())
+                rtnCreate = LocalDatabase.ExecuteLocalSQL(sb.ToString())
+                If rtnCreate.Success = False Then
+                    rtn.Success = False
+                    rtn.ErrorContext = rtnCreate.ErrorContext
+                    Return rtn
+                End If
 
 
                 ' A value of -1 sends this branch to an insert, so tblSyncTables gets a new row
                 ' for the table instead of an update to an existing one.
                 If VersionCheck.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "'," & LocalObjectVersionNo & ")")
+                    rtnCreate = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "'," & LocalObjectVersionNo & ")")
+                    If rtnCreate.Success = False Then
+                        rtn.Success = False
+                        rtn.ErrorContext = rtnCreate.ErrorContext
+                        Return rtn
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & LocalObjectVersionNo & " where TableName = '" & LocalTableName & "'")
+                    rtnCreate = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & LocalObjectVersionNo & " where TableName = '" & LocalTableName & "'")
+                    If rtnCreate.Success = False Then
+                        rtn.Success = False
+                        rtn.ErrorContext = rtnCreate.ErrorContext
+                        Return rtn
+                    End If
                 End If
                 ' False tells callers the table is new and empty. GetMarketingListItemToSyncAsync
                 ' passes this flag on to GetToSyncAsync.
@@ -287,7 +312,7 @@ Public Class MarketingListItemProxy
                             UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
                             UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                            UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+                            UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
                         End If
                         Await UpdateCmd.ExecuteNonQueryAsync
                     Catch ex As Exception
