@@ -51,7 +51,7 @@ Public Class ProductLicenceProxy
                     If Not LocalDrop.Success Then
                         cmd.Success = False
                         cmd.ErrorContext = LocalDrop.ErrorContext
-                        Return LocalDrop
+                        Return cmd
                     End If
                 End If
 
@@ -64,14 +64,34 @@ Public Class ProductLicenceProxy
                 strSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 strSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 strSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(strSQL.ToString)
+                Dim LocalCreate = LocalDatabase.ExecuteLocalSQL(strSQL.ToString)
+                If Not LocalCreate.Success Then
+                    cmd.Success = False
+                    cmd.ErrorContext = LocalCreate.ErrorContext
+                    Return cmd
+                End If
 
-                LocalDatabase.ExecuteLocalSQL("CREATE INDEX " & strTableName & "_CustomerID On " & strTableName & " (CustomerID)")
+                LocalCreate = LocalDatabase.ExecuteLocalSQL("CREATE INDEX " & strTableName & "_CustomerID On " & strTableName & " (CustomerID)")
+                If Not LocalCreate.Success Then
+                    cmd.Success = False
+                    cmd.ErrorContext = LocalCreate.ErrorContext
+                    Return cmd
+                End If
 
                 If LocalObject.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values (@TableName,@VersionNo)", New SqliteParameter("@TableName", strTableName), New SqliteParameter("@VersionNo", LocalVersion))
+                    LocalCreate = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values (@TableName,@VersionNo)", New SqliteParameter("@TableName", strTableName), New SqliteParameter("@VersionNo", LocalVersion))
+                    If Not LocalCreate.Success Then
+                        cmd.Success = False
+                        cmd.ErrorContext = LocalCreate.ErrorContext
+                        Return cmd
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=@VersionNo where TableName = @TableName", New SqliteParameter("@TableName", strTableName), New SqliteParameter("@VersionNo", LocalVersion))
+                    LocalCreate = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=@VersionNo where TableName = @TableName", New SqliteParameter("@TableName", strTableName), New SqliteParameter("@VersionNo", LocalVersion))
+                    If Not LocalCreate.Success Then
+                        cmd.Success = False
+                        cmd.ErrorContext = LocalCreate.ErrorContext
+                        Return cmd
+                    End If
                 End If
                 cmd.ReplyObject = False
             End If
