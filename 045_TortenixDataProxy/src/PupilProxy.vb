@@ -77,7 +77,7 @@ Partial Public Class PupilProxy
                         ' Returning here leaves the old table and its version row untouched. The
                         ' name is also not added to ValidatedObjectList, so the next call checks
                         ' again.
-                        Return retDrop
+                        Return retObj
                     End If
                 End If
 
@@ -129,7 +129,12 @@ Partial Public Class PupilProxy
                 sbSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sbSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sbSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                Dim retCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not retCreate.Success Then
+                    retObj.Success = False
+                    retObj.ErrorContext = retCreate.ErrorContext
+                    Return retObj
+                End If
 
                 sbSQL = New System.Text.StringBuilder
                 ' Index names carry the table name as a prefix because SQLite index names must be
@@ -137,58 +142,143 @@ Partial Public Class PupilProxy
                 ' not both be indexed. Dropping a table also drops its indexes, so these names are
                 ' free again on each rebuild.
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Disability6 On " & TableName & " (Disability6)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                retCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not retCreate.Success Then
+                    retObj.Success = False
+                    retObj.ErrorContext = retCreate.ErrorContext
+                    Return retObj
+                End If
                 sbSQL = New System.Text.StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Disability7 On " & TableName & " (Disability7)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                retCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not retCreate.Success Then
+                    retObj.Success = False
+                    retObj.ErrorContext = retCreate.ErrorContext
+                    Return retObj
+                End If
                 sbSQL = New System.Text.StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Disability8 On " & TableName & " (Disability8)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                retCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not retCreate.Success Then
+                    retObj.Success = False
+                    retObj.ErrorContext = retCreate.ErrorContext
+                    Return retObj
+                End If
                 sbSQL = New System.Text.StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Disability1 On " & TableName & " (Disability1)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                retCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not retCreate.Success Then
+                    retObj.Success = False
+                    retObj.ErrorContext = retCreate.ErrorContext
+                    Return retObj
+                End If
                 sbSQL = New System.Text.StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Disability2 On " & TableName & " (Disability2)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                retCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not retCreate.Success Then
+                    retObj.Success = False
+                    retObj.ErrorContext = retCreate.ErrorContext
+                    Return retObj
+                End If
                 sbSQL = New System.Text.StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Disability3 On " & TableName & " (Disability3)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                retCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not retCreate.Success Then
+                    retObj.Success = False
+                    retObj.ErrorContext = retCreate.ErrorContext
+                    Return retObj
+                End If
                 sbSQL = New System.Text.StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_EthnicGroup On " & TableName & " (EthnicGroup)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                retCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not retCreate.Success Then
+                    retObj.Success = False
+                    retObj.ErrorContext = retCreate.ErrorContext
+                    Return retObj
+                End If
                 sbSQL = New System.Text.StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_PupilID On " & TableName & " (PupilID)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                retCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not retCreate.Success Then
+                    retObj.Success = False
+                    retObj.ErrorContext = retCreate.ErrorContext
+                    Return retObj
+                End If
                 sbSQL = New System.Text.StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Contact1ID On " & TableName & " (Contact1ID)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                retCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not retCreate.Success Then
+                    retObj.Success = False
+                    retObj.ErrorContext = retCreate.ErrorContext
+                    Return retObj
+                End If
                 sbSQL = New System.Text.StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Contact2ID On " & TableName & " (Contact2ID)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                retCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not retCreate.Success Then
+                    retObj.Success = False
+                    retObj.ErrorContext = retCreate.ErrorContext
+                    Return retObj
+                End If
                 sbSQL = New System.Text.StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Disability4 On " & TableName & " (Disability4)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                retCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not retCreate.Success Then
+                    retObj.Success = False
+                    retObj.ErrorContext = retCreate.ErrorContext
+                    Return retObj
+                End If
                 sbSQL = New System.Text.StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Contact1RelationshipType On " & TableName & " (Contact1RelationshipType)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                retCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not retCreate.Success Then
+                    retObj.Success = False
+                    retObj.ErrorContext = retCreate.ErrorContext
+                    Return retObj
+                End If
                 sbSQL = New System.Text.StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Contact2RelationshipType On " & TableName & " (Contact2RelationshipType)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                retCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not retCreate.Success Then
+                    retObj.Success = False
+                    retObj.ErrorContext = retCreate.ErrorContext
+                    Return retObj
+                End If
                 sbSQL = New System.Text.StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Disability5 On " & TableName & " (Disability5)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                retCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not retCreate.Success Then
+                    retObj.Success = False
+                    retObj.ErrorContext = retCreate.ErrorContext
+                    Return retObj
+                End If
                 sbSQL = New System.Text.StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_PupilNo On " & TableName & " (PupilNo)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                retCreate = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString)
+                If Not retCreate.Success Then
+                    retObj.Success = False
+                    retObj.ErrorContext = retCreate.ErrorContext
+                    Return retObj
+                End If
                 ' The version row is written only after the create and index statements have run.
                 ' An early return on a failed drop leaves the stored number as it was, so the next
                 ' call tries the rebuild again.
                 If retVersionNo.ReplyObject = -1 Then
                     ' Without a column list, this insert only works while tblSyncTables has
                     ' exactly two columns, name then version.
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & tableVersion & ")")
+                    retCreate = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & tableVersion & ")")
+                    If Not retCreate.Success Then
+                        retObj.Success = False
+                        retObj.ErrorContext = retCreate.ErrorContext
+                        Return retObj
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & tableVersion & " where TableName = '" & TableName & "'")
+                    retCreate = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & tableVersion & " where TableName = '" & TableName & "'")
+                    If Not retCreate.Success Then
+                        retObj.Success = False
+                        retObj.ErrorContext = retCreate.ErrorContext
+                        Return retObj
+                    End If
                 End If
 
 
@@ -224,7 +314,7 @@ Partial Public Class PupilProxy
                     If Not retDrop.Success Then
                         retObj.Success = False
                         retObj.ErrorContext = retDrop.ErrorContext
-                        Return retDrop
+                        Return retObj
                     End If
                 End If
                 Dim sbsql As New System.Text.StringBuilder
@@ -302,19 +392,29 @@ Partial Public Class PupilProxy
                 sbsql.AppendLine(vbTab & vbTab & "left join tblEthnicGroup on tblEthnicGroup.EthnicGroup=tblPupil.EthnicGroup")
                 sbsql.AppendLine("")
 
-                ' Unlike the table's create statements, a failed view create returns straight
+                ' Like the table's create statements, a failed view create returns straight
                 ' away. In that case no version row is written and the name is not added to
                 ' ValidatedObjectList.
                 Dim retView = LocalDatabase.ExecuteLocalSQL(sbsql.ToString)
                 If Not retView.Success Then
                     retObj.Success = False
                     retObj.ErrorContext = retView.ErrorContext
-                    Return retView
+                    Return retObj
                 End If
                 If retVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('vw_Pupil'," & viewVersion & ")")
+                    retView = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('vw_Pupil'," & viewVersion & ")")
+                    If Not retView.Success Then
+                        retObj.Success = False
+                        retObj.ErrorContext = retView.ErrorContext
+                        Return retObj
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & viewVersion & " where TableName = 'vw_Pupil'")
+                    retView = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & viewVersion & " where TableName = 'vw_Pupil'")
+                    If Not retView.Success Then
+                        retObj.Success = False
+                        retObj.ErrorContext = retView.ErrorContext
+                        Return retObj
+                    End If
                 End If
             End If
             LocalDatabase.ValidatedObjectList.Add("vw_Pupil")
