@@ -36,7 +36,7 @@ Public Class SchoolTypeProxy
 				If cdrp.Success = False Then
 					rst.Success = cdrp.Success
 					rst.ErrorContext = cdrp.ErrorContext
-					Return cdrp
+					Return rst
 				End If
 			End If
 			Dim SQL As New System.Text.StringBuilder
@@ -48,11 +48,26 @@ Public Class SchoolTypeProxy
 			SQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
 			SQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-			LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+			Dim ccrt = LocalDatabase.ExecuteLocalSQL(SQL.ToString)
+			If ccrt.Success = False Then
+				rst.Success = ccrt.Success
+				rst.ErrorContext = ccrt.ErrorContext
+				Return rst
+			End If
 			If TableVersionNo.ReplyObject = -1 Then
-				LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+				ccrt = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+				If ccrt.Success = False Then
+					rst.Success = ccrt.Success
+					rst.ErrorContext = ccrt.ErrorContext
+					Return rst
+				End If
 			Else
-				LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+				ccrt = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+				If ccrt.Success = False Then
+					rst.Success = ccrt.Success
+					rst.ErrorContext = ccrt.ErrorContext
+					Return rst
+				End If
 			End If
 			rst.ReplyObject = False
 		End If
@@ -157,10 +172,10 @@ Public Class SchoolTypeProxy
 
 						If RecordInSync = True Then
 							cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-							cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+							cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
 						Else
-							cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
-							cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncSchoolTypeModel.LastSyncDateTime)
+							cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
+							cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncSchoolTypeModel.LastSyncDateTime))
 						End If
 						Await cmdUpdate.ExecuteNonQueryAsync
 					Catch ex As Exception
@@ -179,10 +194,10 @@ Public Class SchoolTypeProxy
 
 						If RecordInSync = True Then
 							cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-							cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+							cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
 						Else
-							cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
-							cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", syncSchoolTypeModel.LastSyncDateTime))
+							cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
+							cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncSchoolTypeModel.LastSyncDateTime))
 						End If
 						Await cmdInsert.ExecuteNonQueryAsync
 					Catch ex As Exception
