@@ -60,7 +60,7 @@ Public Class StudyProxy
 					If SRC3.Success = False Then
 						sorc.Success = False
 						sorc.ErrorContext = SRC3.ErrorContext
-						Return SRC3
+						Return sorc
 					End If
 				End If
 
@@ -83,24 +83,49 @@ Public Class StudyProxy
 				sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
 				sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-				LocalDatabase.ExecuteLocalSQL(sb.ToString)
+				Dim SRC4 = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+				If SRC4.Success = False Then
+					sorc.Success = False
+					sorc.ErrorContext = SRC4.ErrorContext
+					Return sorc
+				End If
 
 				sb = New StringBuilder
 
 				sb.AppendLine("CREATE INDEX " & TN & "_ServiceType On " & TN & " (ServiceType)")
 
-				LocalDatabase.ExecuteLocalSQL(sb.ToString)
+				SRC4 = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+				If SRC4.Success = False Then
+					sorc.Success = False
+					sorc.ErrorContext = SRC4.ErrorContext
+					Return sorc
+				End If
 
 				sb = New StringBuilder
 
 				sb.AppendLine("CREATE INDEX " & TN & "_VATCode On " & TN & " (VATCode)")
 
-				LocalDatabase.ExecuteLocalSQL(sb.ToString)
+				SRC4 = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+				If SRC4.Success = False Then
+					sorc.Success = False
+					sorc.ErrorContext = SRC4.ErrorContext
+					Return sorc
+				End If
 
 				If tblVersion = -1 Then
-					LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TN & "'," & CurrentVersion & ")")
+					SRC4 = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TN & "'," & CurrentVersion & ")")
+					If SRC4.Success = False Then
+						sorc.Success = False
+						sorc.ErrorContext = SRC4.ErrorContext
+						Return sorc
+					End If
 				Else
-					LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersion & " where TableName = '" & TN & "'")
+					SRC4 = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & CurrentVersion & " where TableName = '" & TN & "'")
+					If SRC4.Success = False Then
+						sorc.Success = False
+						sorc.ErrorContext = SRC4.ErrorContext
+						Return sorc
+					End If
 				End If
 				sorc.ReplyObject = False
 			End If
@@ -305,21 +330,21 @@ Public Class StudyProxy
 						updateCmd.Parameters.AddWithValue("@StudyDsc", lookupMod.StudyDsc)
 						updateCmd.Parameters.AddWithValue("@StudyCode", lookupMod.StudyCode)
 						updateCmd.Parameters.AddWithValue("@ServiceType", lookupMod.ServiceType.ToString)
-						updateCmd.Parameters.AddWithValue("@StartDate", $"{lookupMod.StartDate:yyyy-MM-dd HH:MM}")
-						updateCmd.Parameters.AddWithValue("@EndDate", $"{lookupMod.EndDate:yyyy-MM-dd HH:MM}")
+						updateCmd.Parameters.AddWithValue("@StartDate", $"{lookupMod.StartDate:yyyy-MM-dd HH:mm}")
+						updateCmd.Parameters.AddWithValue("@EndDate", $"{lookupMod.EndDate:yyyy-MM-dd HH:mm}")
 						updateCmd.Parameters.AddWithValue("@Instructions", lookupMod.Instructions)
 						updateCmd.Parameters.AddWithValue("@StudyStatus", lookupMod.StudyStatus)
 						updateCmd.Parameters.AddWithValue("@VATCode", lookupMod.VATCode.ToString)
-						updateCmd.Parameters.AddWithValue("@PaymentDueBy", $"{lookupMod.PaymentDueBy:yyyy-MM-dd HH:MM}")
+						updateCmd.Parameters.AddWithValue("@PaymentDueBy", $"{lookupMod.PaymentDueBy:yyyy-MM-dd HH:mm}")
 						updateCmd.Parameters.AddWithValue("@OfferInstallments", lookupMod.OfferInstallments)
 						updateCmd.Parameters.AddWithValue("@Archive", lookupMod.Archive)
 
 						If RecordInSync Then
 							updateCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-							updateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:MM}")
+							updateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
 						Else
-							updateCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:MM}")
-							updateCmd.Parameters.AddWithValue("@LastSyncDateTime", lookupMod.LastSyncDateTime)
+							updateCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
+							updateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{lookupMod.LastSyncDateTime:yyyy-MM-dd HH:mm}")
 						End If
 
 						Await updateCmd.ExecuteNonQueryAsync
@@ -337,21 +362,21 @@ Public Class StudyProxy
 						InsertCMD.Parameters.AddWithValue("@StudyDsc", lookupMod.StudyDsc)
 						InsertCMD.Parameters.AddWithValue("@StudyCode", lookupMod.StudyCode)
 						InsertCMD.Parameters.AddWithValue("@ServiceType", lookupMod.ServiceType.ToString)
-						InsertCMD.Parameters.AddWithValue("@StartDate", $"{lookupMod.StartDate:yyyy-MM-dd HH:MM}")
-						InsertCMD.Parameters.AddWithValue("@EndDate", $"{lookupMod.EndDate:yyyy-MM-dd HH:MM}")
+						InsertCMD.Parameters.AddWithValue("@StartDate", $"{lookupMod.StartDate:yyyy-MM-dd HH:mm}")
+						InsertCMD.Parameters.AddWithValue("@EndDate", $"{lookupMod.EndDate:yyyy-MM-dd HH:mm}")
 						InsertCMD.Parameters.AddWithValue("@Instructions", lookupMod.Instructions)
 						InsertCMD.Parameters.AddWithValue("@StudyStatus", lookupMod.StudyStatus)
 						InsertCMD.Parameters.AddWithValue("@VATCode", lookupMod.VATCode.ToString)
-						InsertCMD.Parameters.AddWithValue("@PaymentDueBy", $"{lookupMod.PaymentDueBy:yyyy-MM-dd HH:MM}")
+						InsertCMD.Parameters.AddWithValue("@PaymentDueBy", $"{lookupMod.PaymentDueBy:yyyy-MM-dd HH:mm}")
 						InsertCMD.Parameters.AddWithValue("@OfferInstallments", lookupMod.OfferInstallments)
 						InsertCMD.Parameters.AddWithValue("@Archive", lookupMod.Archive)
 
 						If RecordInSync Then
 							InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-							InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:MM}")
+							InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
 						Else
-							InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
-							InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{lookupMod.LastSyncDateTime:yyyy-MM-dd HH:MM}")
+							InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
+							InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", $"{lookupMod.LastSyncDateTime:yyyy-MM-dd HH:mm}")
 						End If
 
 						Await InsertCMD.ExecuteNonQueryAsync
