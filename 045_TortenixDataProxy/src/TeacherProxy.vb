@@ -60,7 +60,7 @@ Partial Public Class TeacherProxy
                 If Not dpres.Success Then
                     ValidateLocalTable.Success = False
                     ValidateLocalTable.ErrorContext = dpres.ErrorContext
-                    Return dpres
+                    Return ValidateLocalTable
                 End If
             End If
             'Create Table 
@@ -102,47 +102,102 @@ Partial Public Class TeacherProxy
             sqlCreate.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
             sqlCreate.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             sqlCreate.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-            LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            Dim cres = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            If Not cres.Success Then
+                ValidateLocalTable.Success = False
+                ValidateLocalTable.ErrorContext = cres.ErrorContext
+                Return ValidateLocalTable
+            End If
 
             sqlCreate = New System.Text.StringBuilder
             sqlCreate.AppendLine("CREATE INDEX " & TableName & "_Area On " & TableName & " (Area)")
-            LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            cres = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            If Not cres.Success Then
+                ValidateLocalTable.Success = False
+                ValidateLocalTable.ErrorContext = cres.ErrorContext
+                Return ValidateLocalTable
+            End If
 
             sqlCreate = New System.Text.StringBuilder
             sqlCreate.AppendLine("CREATE INDEX " & TableName & "_Faculty On " & TableName & " (Faculty)")
-            LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            cres = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            If Not cres.Success Then
+                ValidateLocalTable.Success = False
+                ValidateLocalTable.ErrorContext = cres.ErrorContext
+                Return ValidateLocalTable
+            End If
 
             sqlCreate = New System.Text.StringBuilder
             sqlCreate.AppendLine("CREATE INDEX " & TableName & "_LineManager On " & TableName & " (LineManager)")
-            LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            cres = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            If Not cres.Success Then
+                ValidateLocalTable.Success = False
+                ValidateLocalTable.ErrorContext = cres.ErrorContext
+                Return ValidateLocalTable
+            End If
 
             sqlCreate = New System.Text.StringBuilder
             sqlCreate.AppendLine("CREATE INDEX " & TableName & "_TeacherContract On " & TableName & " (TeacherContract)")
-            LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            cres = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            If Not cres.Success Then
+                ValidateLocalTable.Success = False
+                ValidateLocalTable.ErrorContext = cres.ErrorContext
+                Return ValidateLocalTable
+            End If
 
             sqlCreate = New System.Text.StringBuilder
             sqlCreate.AppendLine("CREATE INDEX " & TableName & "_BOPALocalAuthority On " & TableName & " (BOPALocalAuthority)")
-            LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            cres = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            If Not cres.Success Then
+                ValidateLocalTable.Success = False
+                ValidateLocalTable.ErrorContext = cres.ErrorContext
+                Return ValidateLocalTable
+            End If
 
             sqlCreate = New System.Text.StringBuilder
             sqlCreate.AppendLine("CREATE INDEX " & TableName & "_JobRole On " & TableName & " (JobRole)")
-            LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            cres = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            If Not cres.Success Then
+                ValidateLocalTable.Success = False
+                ValidateLocalTable.ErrorContext = cres.ErrorContext
+                Return ValidateLocalTable
+            End If
 
             sqlCreate = New System.Text.StringBuilder
             sqlCreate.AppendLine("CREATE INDEX " & TableName & "_TeacherID On " & TableName & " (TeacherID)")
-            LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            cres = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            If Not cres.Success Then
+                ValidateLocalTable.Success = False
+                ValidateLocalTable.ErrorContext = cres.ErrorContext
+                Return ValidateLocalTable
+            End If
 
             sqlCreate = New System.Text.StringBuilder
             sqlCreate.AppendLine("CREATE INDEX " & TableName & "_PayReference On " & TableName & " (PayReference)")
-            LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            cres = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            If Not cres.Success Then
+                ValidateLocalTable.Success = False
+                ValidateLocalTable.ErrorContext = cres.ErrorContext
+                Return ValidateLocalTable
+            End If
 
             'Update tblSyncTables To New Table Version
             If LocVerNo.ReplyObject = -1 Then
                 ' A stored version of -1 is treated as having no tblSyncTables row yet, so one is
                 ' inserted. Any other value is updated in place.
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & TableVersion & ")")
+                cres = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & TableVersion & ")")
+                If Not cres.Success Then
+                    ValidateLocalTable.Success = False
+                    ValidateLocalTable.ErrorContext = cres.ErrorContext
+                    Return ValidateLocalTable
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVersion & " where TableName = '" & TableName & "'")
+                cres = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVersion & " where TableName = '" & TableName & "'")
+                If Not cres.Success Then
+                    ValidateLocalTable.Success = False
+                    ValidateLocalTable.ErrorContext = cres.ErrorContext
+                    Return ValidateLocalTable
+                End If
             End If
 
             ' False tells the caller the table was just created and is empty. True means it
