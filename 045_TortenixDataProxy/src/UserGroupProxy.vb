@@ -38,7 +38,7 @@ Partial Public Class UserGroupProxy
                     If Not ddl.Success Then
                         lResult.Success = False
                         lResult.ErrorContext = ddl.ErrorContext
-                        Return ddl
+                        Return lResult
                     End If
                 End If
 
@@ -51,14 +51,29 @@ Partial Public Class UserGroupProxy
                 ddlSB.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 ddlSB.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 ddlSB.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(ddlSB.ToString)
+                Dim createDdl = LocalDatabase.ExecuteLocalSQL(ddlSB.ToString)
+                If Not createDdl.Success Then
+                    lResult.Success = False
+                    lResult.ErrorContext = createDdl.ErrorContext
+                    Return lResult
+                End If
                 '**************************************
 
                 '*****Record the current version number in the SyncTable*****
                 If vrn.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tableName & "',1)")
+                    createDdl = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tableName & "',1)")
+                    If Not createDdl.Success Then
+                        lResult.Success = False
+                        lResult.ErrorContext = createDdl.ErrorContext
+                        Return lResult
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & tableName & "'")
+                    createDdl = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & tableName & "'")
+                    If Not createDdl.Success Then
+                        lResult.Success = False
+                        lResult.ErrorContext = createDdl.ErrorContext
+                        Return lResult
+                    End If
                 End If
                 '**************************************
                 lResult.ReplyObject = False
