@@ -58,7 +58,7 @@ Public Class UserRightProxy
                     If Not LocalDrop.Success Then
                         cmd.Success = False
                         cmd.ErrorContext = LocalDrop.ErrorContext
-                        Return LocalDrop
+                        Return cmd
                     End If
                 End If
 
@@ -71,11 +71,21 @@ Public Class UserRightProxy
                 strSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 strSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(strSQL.ToString)
+                Dim LocalCreate = LocalDatabase.ExecuteLocalSQL(strSQL.ToString)
+                If Not LocalCreate.Success Then
+                    cmd.Success = False
+                    cmd.ErrorContext = LocalCreate.ErrorContext
+                    Return cmd
+                End If
 
                 strSQL = New Text.StringBuilder
                 strSQL.AppendLine("CREATE INDEX " & strTableName & "_UserID On " & strTableName & " (UserID)")
-                LocalDatabase.ExecuteLocalSQL(strSQL.ToString)
+                LocalCreate = LocalDatabase.ExecuteLocalSQL(strSQL.ToString)
+                If Not LocalCreate.Success Then
+                    cmd.Success = False
+                    cmd.ErrorContext = LocalCreate.ErrorContext
+                    Return cmd
+                End If
 
                 Dim SyncTable As String
                 If LocalObject.ReplyObject = -1 Then
