@@ -60,7 +60,7 @@ Public Class VisionObservationQuestionProxy
                 If Not sqlDropReply.Success Then
                     Reply.Success = False
                     Reply.ErrorContext = sqlDropReply.ErrorContext
-                    Return sqlDropReply
+                    Return Reply
                 End If
             End If
 
@@ -95,7 +95,12 @@ Public Class VisionObservationQuestionProxy
             sqlCreate.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             sqlCreate.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-            LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            Dim sqlCreateReply = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            If Not sqlCreateReply.Success Then
+                Reply.Success = False
+                Reply.ErrorContext = sqlCreateReply.ErrorContext
+                Return Reply
+            End If
 
             ' Added an appropriate Index based on the VisionObservationCategory field.
             sqlCreate = New StringBuilder
@@ -104,15 +109,30 @@ Public Class VisionObservationQuestionProxy
             ' The index serves the category lookup further down.
             sqlCreate.AppendLine("CREATE INDEX " & sLocalTableName & "_VisionObservationCategory On " & sLocalTableName & " (VisionObservationCategory)")
 
-            LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            sqlCreateReply = LocalDatabase.ExecuteLocalSQL(sqlCreate.ToString)
+            If Not sqlCreateReply.Success Then
+                Reply.Success = False
+                Reply.ErrorContext = sqlCreateReply.ErrorContext
+                Return Reply
+            End If
 
             ' A version of -1 is taken to mean tblSyncTables has no row for this table yet, so
             ' one is inserted. Any other value means a row exists and only its VersionNo is
             ' reset to 1.
             If svrLocalTableVersionNoReply.ReplyObject = -1 Then
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sLocalTableName & "',1)")
+                sqlCreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & sLocalTableName & "',1)")
+                If Not sqlCreateReply.Success Then
+                    Reply.Success = False
+                    Reply.ErrorContext = sqlCreateReply.ErrorContext
+                    Return Reply
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & sLocalTableName & "'")
+                sqlCreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & sLocalTableName & "'")
+                If Not sqlCreateReply.Success Then
+                    Reply.Success = False
+                    Reply.ErrorContext = sqlCreateReply.ErrorContext
+                    Return Reply
+                End If
             End If
 
             ' False tells callers the table was just created and is empty. The sync fetch
