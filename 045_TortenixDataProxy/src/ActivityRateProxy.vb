@@ -45,7 +45,7 @@ Public Class ActivityRateProxy
           If localstructure.Success = False Then
             myReply.Success = False
             myReply.ErrorContext = localstructure.ErrorContext
-            Return CType(localstructure, ServerObjectReplyContext(Of Boolean))
+            Return myReply
           End If
 
         End If
@@ -64,11 +64,26 @@ Public Class ActivityRateProxy
         cmdString.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         cmdString.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         cmdString.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        LocalDatabase.ExecuteLocalSQL(cmdString.ToString)
+        Dim localcreate = LocalDatabase.ExecuteLocalSQL(cmdString.ToString)
+        If localcreate.Success = False Then
+          myReply.Success = False
+          myReply.ErrorContext = localcreate.ErrorContext
+          Return myReply
+        End If
         If objVersionNo.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & local_tPrefix & "',1)")
+          localcreate = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & local_tPrefix & "',1)")
+          If localcreate.Success = False Then
+            myReply.Success = False
+            myReply.ErrorContext = localcreate.ErrorContext
+            Return myReply
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & local_tPrefix & "'")
+          localcreate = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & local_tPrefix & "'")
+          If localcreate.Success = False Then
+            myReply.Success = False
+            myReply.ErrorContext = localcreate.ErrorContext
+            Return myReply
+          End If
         End If
         myReply.ReplyObject = False
 
@@ -233,10 +248,10 @@ Public Class ActivityRateProxy
 
             If RecordInSync = True Then
               updateCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-              updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
+              updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
             Else
-              updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
-              updateCmd.Parameters.AddWithValue("@LastSyncDateTime", el.LastSyncDateTime)
+              updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
+              updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", el.LastSyncDateTime))
             End If
 
             Await updateCmd.ExecuteNonQueryAsync()
@@ -263,10 +278,10 @@ Public Class ActivityRateProxy
 
             If RecordInSync = True Then
               insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-              insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
+              insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
             Else
-              insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
-              insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", el.LastSyncDateTime))
+              insertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
+              insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", el.LastSyncDateTime))
             End If
 
             Await insertCmd.ExecuteNonQueryAsync()
