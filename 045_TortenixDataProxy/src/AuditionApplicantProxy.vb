@@ -87,49 +87,124 @@ Partial Public Class AuditionApplicantProxy
                 builder.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 builder.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 builder.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                Dim TableCreated = LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                If Not TableCreated.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = TableCreated.ErrorContext
+                    Return retval
+                End If
                 builder = New StringBuilder
                 builder.AppendLine($"CREATE INDEX {TableName}_PupilID On {TableName} (PupilID)")
-                LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                TableCreated = LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                If Not TableCreated.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = TableCreated.ErrorContext
+                    Return retval
+                End If
                 builder = New StringBuilder
                 builder.AppendLine($"CREATE INDEX {TableName}_Audition On {TableName} (Audition)")
-                LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                TableCreated = LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                If Not TableCreated.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = TableCreated.ErrorContext
+                    Return retval
+                End If
                 builder = New StringBuilder
                 builder.AppendLine($"CREATE INDEX {TableName}_Booker On {TableName} (Booker)")
-                LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                TableCreated = LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                If Not TableCreated.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = TableCreated.ErrorContext
+                    Return retval
+                End If
                 builder = New StringBuilder
                 builder.AppendLine($"CREATE INDEX {TableName}_InterestSource On {TableName} (InterestSource)")
-                LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                TableCreated = LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                If Not TableCreated.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = TableCreated.ErrorContext
+                    Return retval
+                End If
                 builder = New StringBuilder
                 builder.AppendLine($"CREATE INDEX {TableName}_LeaveReason On {TableName} (LeaveReason)")
-                LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                TableCreated = LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                If Not TableCreated.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = TableCreated.ErrorContext
+                    Return retval
+                End If
                 builder = New StringBuilder
                 builder.AppendLine($"CREATE INDEX {TableName}_VATCode On {TableName} (VATCode)")
-                LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                TableCreated = LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                If Not TableCreated.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = TableCreated.ErrorContext
+                    Return retval
+                End If
                 builder = New StringBuilder
                 builder.AppendLine($"CREATE INDEX {TableName}_DiscountCodeID On {TableName} (DiscountCodeID)")
-                LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                TableCreated = LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                If Not TableCreated.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = TableCreated.ErrorContext
+                    Return retval
+                End If
                 builder = New StringBuilder
                 builder.AppendLine($"CREATE INDEX {TableName}_Bursary1 On {TableName} (Bursary1)")
-                LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                TableCreated = LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                If Not TableCreated.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = TableCreated.ErrorContext
+                    Return retval
+                End If
                 builder = New StringBuilder
                 builder.AppendLine($"CREATE INDEX {TableName}_InvoiceTransID On {TableName} (InvoiceTransID)")
-                LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                TableCreated = LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                If Not TableCreated.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = TableCreated.ErrorContext
+                    Return retval
+                End If
                 builder = New StringBuilder
                 builder.AppendLine($"CREATE INDEX {TableName}_Bursary2 On {TableName} (Bursary2)")
-                LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                TableCreated = LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                If Not TableCreated.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = TableCreated.ErrorContext
+                    Return retval
+                End If
                 builder = New StringBuilder
                 builder.AppendLine($"CREATE INDEX {TableName}_AdditionalInformationForm On {TableName} (AdditionalInformationForm)")
-                LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                TableCreated = LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                If Not TableCreated.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = TableCreated.ErrorContext
+                    Return retval
+                End If
                 builder = New StringBuilder
                 builder.AppendLine($"CREATE INDEX {TableName}_Debtor On {TableName} (Debtor)")
-                LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                TableCreated = LocalDatabase.ExecuteLocalSQL(builder.ToString)
+                If Not TableCreated.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = TableCreated.ErrorContext
+                    Return retval
+                End If
                 ' A stored version of -1 is treated as having no tblSyncTables row yet, so one is
                 ' inserted. Any other value updates the existing row.
                 If OldResult.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{TableName}',{NewVersionNo})")
+                    TableCreated = LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{TableName}',{NewVersionNo})")
+                    If Not TableCreated.Success Then
+                        retval.Success = False
+                        retval.ErrorContext = TableCreated.ErrorContext
+                        Return retval
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={NewVersionNo} where TableName = '{TableName}'")
+                    TableCreated = LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={NewVersionNo} where TableName = '{TableName}'")
+                    If Not TableCreated.Success Then
+                        retval.Success = False
+                        retval.ErrorContext = TableCreated.ErrorContext
+                        Return retval
+                    End If
                 End If
                 ' Signals that the table was rebuilt and holds no rows.
                 retval.ReplyObject = False
