@@ -37,7 +37,7 @@ Public Class AuditionExamBoardProxy
                 If Not sr.Success Then
                     rm.Success = False
                     rm.ErrorContext = sr.ErrorContext
-                    Return sr
+                    Return rm
                 End If
             End If
 
@@ -50,21 +50,46 @@ Public Class AuditionExamBoardProxy
             sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
             sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
             sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            Dim cr As Xperios.Core.ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If Not cr.Success Then
+                rm.Success = False
+                rm.ErrorContext = cr.ErrorContext
+                Return rm
+            End If
 
             sb = New Text.StringBuilder
             sb.AppendLine("CREATE INDEX " & LocalTableName & "_ExamBoard On " & LocalTableName & " (ExamBoard)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            cr = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If Not cr.Success Then
+                rm.Success = False
+                rm.ErrorContext = cr.ErrorContext
+                Return rm
+            End If
 
             sb = New Text.StringBuilder
             sb.AppendLine("CREATE INDEX " & LocalTableName & "_Audition On " & LocalTableName & " (Audition)")
-            LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            cr = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+            If Not cr.Success Then
+                rm.Success = False
+                rm.ErrorContext = cr.ErrorContext
+                Return rm
+            End If
 
             'Update version.
             If LocalVersionNo.ReplyObject = -1 Then
-                LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "'," & localvn.ToString & ")")
+                cr = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "'," & localvn.ToString & ")")
+                If Not cr.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = cr.ErrorContext
+                    Return rm
+                End If
             Else
-                LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & localvn.ToString & " where TableName = '" & LocalTableName & "'")
+                cr = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & localvn.ToString & " where TableName = '" & LocalTableName & "'")
+                If Not cr.Success Then
+                    rm.Success = False
+                    rm.ErrorContext = cr.ErrorContext
+                    Return rm
+                End If
             End If
             rm.ReplyObject = False
         End If
@@ -200,10 +225,10 @@ Public Class AuditionExamBoardProxy
                     updatec.Parameters.AddWithValue("@ExamBoard", syncAuditionExamBoardModel.ExamBoard.ToString)
                     If RecordInSync Then
                         updatec.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                        updatec.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:MM}")
+                        updatec.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                     Else
-                        updatec.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:MM}")
-                        updatec.Parameters.AddWithValue("@LastSyncDateTime", syncAuditionExamBoardModel.LastSyncDateTime)
+                        updatec.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
+                        updatec.Parameters.AddWithValue("@LastSyncDateTime", $"{syncAuditionExamBoardModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                     End If
                     Await updatec.ExecuteNonQueryAsync
                 Else
@@ -213,11 +238,11 @@ Public Class AuditionExamBoardProxy
                     insc.Parameters.AddWithValue("@Audition", syncAuditionExamBoardModel.Audition.ToString)
                     insc.Parameters.AddWithValue("@ExamBoard", syncAuditionExamBoardModel.ExamBoard.ToString)
                     If RecordInSync Then
-                        insc.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:MM}")
-                        insc.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:MM}")
+                        insc.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
+                        insc.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                     Else
-                        insc.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
-                        insc.Parameters.AddWithValue("@LastSyncDateTime", $"{syncAuditionExamBoardModel.LastSyncDateTime:yyyy-MM-dd HH:MM}")
+                        insc.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
+                        insc.Parameters.AddWithValue("@LastSyncDateTime", $"{syncAuditionExamBoardModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
                     End If
 
                     Await insc.ExecuteNonQueryAsync
