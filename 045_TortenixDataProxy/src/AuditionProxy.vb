@@ -108,46 +108,101 @@ Partial Public Class AuditionProxy
                 lsSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 lsSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 lsSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                lRes = LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                If (Not lRes.Success) Then
+                    ValidateLocalTable.Success = False
+                    ValidateLocalTable.ErrorContext = lRes.ErrorContext
+                    Return ValidateLocalTable
+                End If
 
                 lsSQL = New Text.StringBuilder
                 lsSQL.AppendLine("CREATE INDEX " & lTableName & "_ActivityLevel On " & lTableName & " (ActivityLevel)")
-                LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                lRes = LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                If (Not lRes.Success) Then
+                    ValidateLocalTable.Success = False
+                    ValidateLocalTable.ErrorContext = lRes.ErrorContext
+                    Return ValidateLocalTable
+                End If
 
                 lsSQL = New Text.StringBuilder
                 lsSQL.AppendLine("CREATE INDEX " & lTableName & "_ActivitySection On " & lTableName & " (ActivitySection)")
-                LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                lRes = LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                If (Not lRes.Success) Then
+                    ValidateLocalTable.Success = False
+                    ValidateLocalTable.ErrorContext = lRes.ErrorContext
+                    Return ValidateLocalTable
+                End If
 
                 lsSQL = New Text.StringBuilder
                 lsSQL.AppendLine("CREATE INDEX " & lTableName & "_LedgerCode On " & lTableName & " (LedgerCode)")
-                LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                lRes = LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                If (Not lRes.Success) Then
+                    ValidateLocalTable.Success = False
+                    ValidateLocalTable.ErrorContext = lRes.ErrorContext
+                    Return ValidateLocalTable
+                End If
 
                 lsSQL = New Text.StringBuilder
                 lsSQL.AppendLine("CREATE INDEX " & lTableName & "_AdditionalInformationForm On " & lTableName & " (AdditionalInformationForm)")
-                LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                lRes = LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                If (Not lRes.Success) Then
+                    ValidateLocalTable.Success = False
+                    ValidateLocalTable.ErrorContext = lRes.ErrorContext
+                    Return ValidateLocalTable
+                End If
 
                 lsSQL = New Text.StringBuilder
                 lsSQL.AppendLine("CREATE INDEX " & lTableName & "_AuditionResultForm On " & lTableName & " (AuditionResultForm)")
-                LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                lRes = LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                If (Not lRes.Success) Then
+                    ValidateLocalTable.Success = False
+                    ValidateLocalTable.ErrorContext = lRes.ErrorContext
+                    Return ValidateLocalTable
+                End If
 
                 lsSQL = New Text.StringBuilder
                 lsSQL.AppendLine("CREATE INDEX " & lTableName & "_ServiceType On " & lTableName & " (ServiceType)")
-                LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                lRes = LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                If (Not lRes.Success) Then
+                    ValidateLocalTable.Success = False
+                    ValidateLocalTable.ErrorContext = lRes.ErrorContext
+                    Return ValidateLocalTable
+                End If
 
                 lsSQL = New Text.StringBuilder
                 lsSQL.AppendLine("CREATE INDEX " & lTableName & "_VATCode On " & lTableName & " (VATCode)")
-                LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                lRes = LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                If (Not lRes.Success) Then
+                    ValidateLocalTable.Success = False
+                    ValidateLocalTable.ErrorContext = lRes.ErrorContext
+                    Return ValidateLocalTable
+                End If
 
                 lsSQL = New Text.StringBuilder
                 lsSQL.AppendLine("CREATE INDEX " & lTableName & "_AuditionCode On " & lTableName & " (AuditionCode)")
-                LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                lRes = LocalDatabase.ExecuteLocalSQL(lsSQL.ToString)
+                If (Not lRes.Success) Then
+                    ValidateLocalTable.Success = False
+                    ValidateLocalTable.ErrorContext = lRes.ErrorContext
+                    Return ValidateLocalTable
+                End If
 
                 ' A version of -1 is taken to mean tblSyncTables has no row for this table
                 ' yet, so one is inserted instead of updated.
                 If (luResult.ReplyObject = -1) Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & lTableName & "'," & liTableVersionNo & ")")
+                    lRes = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & lTableName & "'," & liTableVersionNo & ")")
+                    If (Not lRes.Success) Then
+                        ValidateLocalTable.Success = False
+                        ValidateLocalTable.ErrorContext = lRes.ErrorContext
+                        Return ValidateLocalTable
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & liTableVersionNo & " where TableName = '" & lTableName & "'")
+                    lRes = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & liTableVersionNo & " where TableName = '" & lTableName & "'")
+                    If (Not lRes.Success) Then
+                        ValidateLocalTable.Success = False
+                        ValidateLocalTable.ErrorContext = lRes.ErrorContext
+                        Return ValidateLocalTable
+                    End If
                 End If
 
                 ' Reports that the table was rebuilt and now holds no rows.
