@@ -90,59 +90,139 @@ Partial Public Class CardScheduleLineProxy
         lsb_createsQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         lsb_createsQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-        LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        Dim createtableresult = LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        If Not createtableresult.Success Then
+          Result.Success = False
+          Result.ErrorContext = createtableresult.ErrorContext
+          Return Result
+        End If
 
         lsb_createsQL = New Text.StringBuilder
         ' Index names are prefixed with the table name so the master and local tables can each
         ' have their own indexes.
         lsb_createsQL.AppendLine("CREATE INDEX " + TableName + "_CardSchedule On " + TableName + " (CardSchedule)")
-        LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        createtableresult = LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        If Not createtableresult.Success Then
+          Result.Success = False
+          Result.ErrorContext = createtableresult.ErrorContext
+          Return Result
+        End If
         lsb_createsQL = New Text.StringBuilder
         lsb_createsQL.AppendLine("CREATE INDEX " + TableName + "_CardTransactionManual On " + TableName + " (CardTransactionManual)")
-        LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        createtableresult = LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        If Not createtableresult.Success Then
+          Result.Success = False
+          Result.ErrorContext = createtableresult.ErrorContext
+          Return Result
+        End If
         lsb_createsQL = New Text.StringBuilder
         lsb_createsQL.AppendLine("CREATE INDEX " + TableName + "_CardTransaction1 On " + TableName + " (CardTransaction1)")
-        LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        createtableresult = LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        If Not createtableresult.Success Then
+          Result.Success = False
+          Result.ErrorContext = createtableresult.ErrorContext
+          Return Result
+        End If
         lsb_createsQL = New Text.StringBuilder
         lsb_createsQL.AppendLine("CREATE INDEX " + TableName + "_CardTransaction2 On " + TableName + " (CardTransaction2)")
-        LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        createtableresult = LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        If Not createtableresult.Success Then
+          Result.Success = False
+          Result.ErrorContext = createtableresult.ErrorContext
+          Return Result
+        End If
         lsb_createsQL = New Text.StringBuilder
         lsb_createsQL.AppendLine("CREATE INDEX " + TableName + "_CardTransaction3 On " + TableName + " (CardTransaction3)")
-        LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        createtableresult = LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        If Not createtableresult.Success Then
+          Result.Success = False
+          Result.ErrorContext = createtableresult.ErrorContext
+          Return Result
+        End If
         lsb_createsQL = New Text.StringBuilder
         lsb_createsQL.AppendLine("CREATE INDEX " + TableName + "_CardTransaction4 On " + TableName + " (CardTransaction4)")
-        LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        createtableresult = LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        If Not createtableresult.Success Then
+          Result.Success = False
+          Result.ErrorContext = createtableresult.ErrorContext
+          Return Result
+        End If
         lsb_createsQL = New Text.StringBuilder
         lsb_createsQL.AppendLine("CREATE INDEX " + TableName + "_CardTransactionNoticeEmail On " + TableName + " (CardTransactionNoticeEmail)")
-        LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        createtableresult = LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        If Not createtableresult.Success Then
+          Result.Success = False
+          Result.ErrorContext = createtableresult.ErrorContext
+          Return Result
+        End If
         lsb_createsQL = New Text.StringBuilder
         lsb_createsQL.AppendLine("CREATE INDEX " + TableName + "_CardTransaction1FailedEmail On " + TableName + " (CardTransaction1FailedEmail)")
-        LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        createtableresult = LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        If Not createtableresult.Success Then
+          Result.Success = False
+          Result.ErrorContext = createtableresult.ErrorContext
+          Return Result
+        End If
         lsb_createsQL = New Text.StringBuilder
         lsb_createsQL.AppendLine("CREATE INDEX " + TableName + "_CardTransaction2FailedEmail On " + TableName + " (CardTransaction2FailedEmail)")
-        LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        createtableresult = LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        If Not createtableresult.Success Then
+          Result.Success = False
+          Result.ErrorContext = createtableresult.ErrorContext
+          Return Result
+        End If
         lsb_createsQL = New Text.StringBuilder
         lsb_createsQL.AppendLine("CREATE INDEX " + TableName + "_CardTransaction3FailedEmail On " + TableName + " (CardTransaction3FailedEmail)")
-        LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        createtableresult = LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        If Not createtableresult.Success Then
+          Result.Success = False
+          Result.ErrorContext = createtableresult.ErrorContext
+          Return Result
+        End If
         lsb_createsQL = New Text.StringBuilder
         lsb_createsQL.AppendLine("CREATE INDEX " + TableName + "_CardTransaction4FailedEmail On " + TableName + " (CardTransaction4FailedEmail)")
-        LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        createtableresult = LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        If Not createtableresult.Success Then
+          Result.Success = False
+          Result.ErrorContext = createtableresult.ErrorContext
+          Return Result
+        End If
         lsb_createsQL = New Text.StringBuilder
         lsb_createsQL.AppendLine("CREATE INDEX " + TableName + "_CardTransactionSuccessEmail On " + TableName + " (CardTransactionSuccessEmail)")
-        LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        createtableresult = LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        If Not createtableresult.Success Then
+          Result.Success = False
+          Result.ErrorContext = createtableresult.ErrorContext
+          Return Result
+        End If
 
 
         lsb_createsQL = New Text.StringBuilder
         lsb_createsQL.AppendLine("CREATE INDEX " + TableName + "_DueDate On " + TableName + " (DueDate)")
-        LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        createtableresult = LocalDatabase.ExecuteLocalSQL(lsb_createsQL.ToString)
+        If Not createtableresult.Success Then
+          Result.Success = False
+          Result.ErrorContext = createtableresult.ErrorContext
+          Return Result
+        End If
 
 
         ' A version of -1 means the table has no row in tblSyncTables yet, so one is inserted.
         ' Otherwise the existing row is updated.
         If LocalReply.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" + TableName + "',1)")
+          createtableresult = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" + TableName + "',1)")
+          If Not createtableresult.Success Then
+            Result.Success = False
+            Result.ErrorContext = createtableresult.ErrorContext
+            Return Result
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" + TableName + "'")
+          createtableresult = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" + TableName + "'")
+          If Not createtableresult.Success Then
+            Result.Success = False
+            Result.ErrorContext = createtableresult.ErrorContext
+            Return Result
+          End If
         End If
 
         Result.ReplyObject = False
