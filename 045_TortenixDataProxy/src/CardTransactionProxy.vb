@@ -71,23 +71,53 @@ Public Class CardTransactionProxy
                 SB.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 SB.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 SB.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(SB.ToString)
+                SRCER = LocalDatabase.ExecuteLocalSQL(SB.ToString)
+                If SRCER.Success = False Then
+                    SRC.Success = False
+                    SRC.ErrorContext = SRCER.ErrorContext
+                    Return SRC
+                End If
 
                 'create indexes
                 SB = New StringBuilder
                 SB.AppendLine("CREATE INDEX " & TableName & "_ParentCardTransaction On " & TableName & " (ParentCardTransaction)")
-                LocalDatabase.ExecuteLocalSQL(SB.ToString)
+                SRCER = LocalDatabase.ExecuteLocalSQL(SB.ToString)
+                If SRCER.Success = False Then
+                    SRC.Success = False
+                    SRC.ErrorContext = SRCER.ErrorContext
+                    Return SRC
+                End If
                 SB = New StringBuilder
                 SB.AppendLine("CREATE INDEX " & TableName & "_InvoiceTransID On " & TableName & " (InvoiceTransID)")
-                LocalDatabase.ExecuteLocalSQL(SB.ToString)
+                SRCER = LocalDatabase.ExecuteLocalSQL(SB.ToString)
+                If SRCER.Success = False Then
+                    SRC.Success = False
+                    SRC.ErrorContext = SRCER.ErrorContext
+                    Return SRC
+                End If
                 SB = New StringBuilder
                 SB.AppendLine("CREATE INDEX " & TableName & "_Debtor On " & TableName & " (Debtor)")
-                LocalDatabase.ExecuteLocalSQL(SB.ToString)
+                SRCER = LocalDatabase.ExecuteLocalSQL(SB.ToString)
+                If SRCER.Success = False Then
+                    SRC.Success = False
+                    SRC.ErrorContext = SRCER.ErrorContext
+                    Return SRC
+                End If
 
                 If SRCVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & LatestTableVersion & ")")
+                    SRCER = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "'," & LatestTableVersion & ")")
+                    If SRCER.Success = False Then
+                        SRC.Success = False
+                        SRC.ErrorContext = SRCER.ErrorContext
+                        Return SRC
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & LatestTableVersion & " where TableName = '" & TableName & "'")
+                    SRCER = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & LatestTableVersion & " where TableName = '" & TableName & "'")
+                    If SRCER.Success = False Then
+                        SRC.Success = False
+                        SRC.ErrorContext = SRCER.ErrorContext
+                        Return SRC
+                    End If
                 End If
 
                 SRC.ReplyObject = False
@@ -234,7 +264,7 @@ Public Class CardTransactionProxy
                         SqlCmdUpdate.Parameters.Clear()
                         SqlCmdUpdate.Parameters.AddWithValue("@CardTransaction", Model.CardTransaction.ToString)
                         SqlCmdUpdate.Parameters.AddWithValue("@Debtor", Model.Debtor.ToString)
-                        SqlCmdUpdate.Parameters.AddWithValue("@TransDate", String.Format("{0:yyyy-MM-dd HH:MM}", Model.TransDate))
+                        SqlCmdUpdate.Parameters.AddWithValue("@TransDate", String.Format("{0:yyyy-MM-dd HH:mm}", Model.TransDate))
                         SqlCmdUpdate.Parameters.AddWithValue("@TransValue", Model.TransValue)
                         SqlCmdUpdate.Parameters.AddWithValue("@InvoiceTransID", Model.InvoiceTransID.ToString)
                         SqlCmdUpdate.Parameters.AddWithValue("@CardTransRef", Model.CardTransRef)
@@ -252,9 +282,9 @@ Public Class CardTransactionProxy
                         SqlCmdUpdate.Parameters.AddWithValue("@RefundedValue", Model.RefundedValue)
                         If RecordInSync Then
                             SqlCmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", System.DBNull.Value)
-                            SqlCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+                            SqlCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            SqlCmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+                            SqlCmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             SqlCmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
                         End If
                         Await SqlCmdUpdate.ExecuteNonQueryAsync
@@ -262,7 +292,7 @@ Public Class CardTransactionProxy
                         SqlCmdInsert.Parameters.Clear()
                         SqlCmdInsert.Parameters.AddWithValue("@CardTransaction", Model.CardTransaction.ToString)
                         SqlCmdInsert.Parameters.AddWithValue("@Debtor", Model.Debtor.ToString)
-                        SqlCmdInsert.Parameters.AddWithValue("@TransDate", String.Format("{0:yyyy-MM-dd HH:MM}", Model.TransDate))
+                        SqlCmdInsert.Parameters.AddWithValue("@TransDate", String.Format("{0:yyyy-MM-dd HH:mm}", Model.TransDate))
                         SqlCmdInsert.Parameters.AddWithValue("@TransValue", Model.TransValue)
                         SqlCmdInsert.Parameters.AddWithValue("@InvoiceTransID", Model.InvoiceTransID.ToString)
                         SqlCmdInsert.Parameters.AddWithValue("@CardTransRef", Model.CardTransRef)
@@ -280,9 +310,9 @@ Public Class CardTransactionProxy
                         SqlCmdInsert.Parameters.AddWithValue("@RefundedValue", Model.RefundedValue)
                         If RecordInSync Then
                             SqlCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            SqlCmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+                            SqlCmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            SqlCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+                            SqlCmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             SqlCmdInsert.Parameters.AddWithValue("@LastSyncDateTime", Model.LastSyncDateTime)
                         End If
                         Await SqlCmdInsert.ExecuteNonQueryAsync
