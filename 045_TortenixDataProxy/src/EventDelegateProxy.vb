@@ -122,7 +122,12 @@ Partial Public Class EventDelegateProxy
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                Dim CreateResult As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateResult.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = CreateResult.ErrorContext
+                    Return retval
+                End If
 
                 sb = New System.Text.StringBuilder
                 ' Index names are prefixed with ObjectName because SQLite index names must be
@@ -130,63 +135,138 @@ Partial Public Class EventDelegateProxy
                 ' names. Dropping the table also drops its indexes, which lets these names be
                 ' reused on a rebuild.
                 sb.AppendLine("CREATE INDEX " & ObjectName & "_VATCode On " & ObjectName & " (VATCode)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateResult.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = CreateResult.ErrorContext
+                    Return retval
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & ObjectName & "_AdditionalInformationForm On " & ObjectName & " (AdditionalInformationForm)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateResult.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = CreateResult.ErrorContext
+                    Return retval
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & ObjectName & "_PupilID On " & ObjectName & " (PupilID)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateResult.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = CreateResult.ErrorContext
+                    Return retval
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & ObjectName & "_EventID On " & ObjectName & " (EventID)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateResult.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = CreateResult.ErrorContext
+                    Return retval
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & ObjectName & "_Booker On " & ObjectName & " (Booker)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateResult.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = CreateResult.ErrorContext
+                    Return retval
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & ObjectName & "_InvoiceTransID On " & ObjectName & " (InvoiceTransID)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateResult.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = CreateResult.ErrorContext
+                    Return retval
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & ObjectName & "_DepositInvoiceTransID On " & ObjectName & " (DepositInvoiceTransID)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateResult.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = CreateResult.ErrorContext
+                    Return retval
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & ObjectName & "_Debtor On " & ObjectName & " (Debtor)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateResult.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = CreateResult.ErrorContext
+                    Return retval
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & ObjectName & "_InterestSource On " & ObjectName & " (InterestSource)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateResult.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = CreateResult.ErrorContext
+                    Return retval
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & ObjectName & "_Bursary1 On " & ObjectName & " (Bursary1)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateResult.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = CreateResult.ErrorContext
+                    Return retval
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & ObjectName & "_Bursary2 On " & ObjectName & " (Bursary2)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateResult.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = CreateResult.ErrorContext
+                    Return retval
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & ObjectName & "_DiscountCodeID On " & ObjectName & " (DiscountCodeID)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateResult.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = CreateResult.ErrorContext
+                    Return retval
+                End If
 
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & ObjectName & "_LeaveReason On " & ObjectName & " (LeaveReason)")
-                LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                CreateResult = LocalDatabase.ExecuteLocalSQL(sb.ToString)
+                If Not CreateResult.Success Then
+                    retval.Success = False
+                    retval.ErrorContext = CreateResult.ErrorContext
+                    Return retval
+                End If
 
                 ' A version of -1 means tblSyncTables has no row for this table yet, so a row
                 ' is inserted; otherwise the existing row is updated. The version is only
                 ' recorded after the table and indexes have been created.
                 If VersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ObjectName & "'," & ToVersion & ")")
+                    CreateResult = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & ObjectName & "'," & ToVersion & ")")
+                    If Not CreateResult.Success Then
+                        retval.Success = False
+                        retval.ErrorContext = CreateResult.ErrorContext
+                        Return retval
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & ToVersion & " where TableName = '" & ObjectName & "'")
+                    CreateResult = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & ToVersion & " where TableName = '" & ObjectName & "'")
+                    If Not CreateResult.Success Then
+                        retval.Success = False
+                        retval.ErrorContext = CreateResult.ErrorContext
+                        Return retval
+                    End If
                 End If
 
                 ' False tells the caller that the table was just created and is empty. True
