@@ -111,64 +111,139 @@ Partial Public Class EventProxy
                 sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
                 'create table
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                Dim crc As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not crc.Success Then
+                    RC.Success = False
+                    RC.ErrorContext = crc.ErrorContext
+                    Return RC
+                End If
 
                 sql = New System.Text.StringBuilder
                 ' Index names carry the table name so the plain and Master tables can both have
                 ' their indexes. SQLite index names must be unique across the whole database.
                 sql.AppendLine("CREATE INDEX " & tn & "_CentreID On " & tn & " (CentreID)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not crc.Success Then
+                    RC.Success = False
+                    RC.ErrorContext = crc.ErrorContext
+                    Return RC
+                End If
 
                 sql = New System.Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & tn & "_PrimaryTeacherID On " & tn & " (PrimaryTeacherID)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not crc.Success Then
+                    RC.Success = False
+                    RC.ErrorContext = crc.ErrorContext
+                    Return RC
+                End If
 
                 sql = New System.Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & tn & "_CreatedBy On " & tn & " (CreatedBy)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not crc.Success Then
+                    RC.Success = False
+                    RC.ErrorContext = crc.ErrorContext
+                    Return RC
+                End If
 
                 sql = New System.Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & tn & "_ApprovedBy On " & tn & " (ApprovedBy)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not crc.Success Then
+                    RC.Success = False
+                    RC.ErrorContext = crc.ErrorContext
+                    Return RC
+                End If
 
                 sql = New System.Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & tn & "_ServiceType On " & tn & " (ServiceType)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not crc.Success Then
+                    RC.Success = False
+                    RC.ErrorContext = crc.ErrorContext
+                    Return RC
+                End If
 
                 sql = New System.Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & tn & "_VATCode On " & tn & " (VATCode)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not crc.Success Then
+                    RC.Success = False
+                    RC.ErrorContext = crc.ErrorContext
+                    Return RC
+                End If
 
                 sql = New System.Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & tn & "_ActivityCancelReason On " & tn & " (ActivityCancelReason)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not crc.Success Then
+                    RC.Success = False
+                    RC.ErrorContext = crc.ErrorContext
+                    Return RC
+                End If
 
                 sql = New System.Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & tn & "_ActivityLevel On " & tn & " (ActivityLevel)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not crc.Success Then
+                    RC.Success = False
+                    RC.ErrorContext = crc.ErrorContext
+                    Return RC
+                End If
 
                 sql = New System.Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & tn & "_ActivitySection On " & tn & " (ActivitySection)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not crc.Success Then
+                    RC.Success = False
+                    RC.ErrorContext = crc.ErrorContext
+                    Return RC
+                End If
 
                 sql = New System.Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & tn & "_LedgerCode On " & tn & " (LedgerCode)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not crc.Success Then
+                    RC.Success = False
+                    RC.ErrorContext = crc.ErrorContext
+                    Return RC
+                End If
 
                 sql = New System.Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & tn & "_AdditionalInformationForm On " & tn & " (AdditionalInformationForm)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not crc.Success Then
+                    RC.Success = False
+                    RC.ErrorContext = crc.ErrorContext
+                    Return RC
+                End If
 
                 sql = New System.Text.StringBuilder
                 sql.AppendLine("CREATE INDEX " & tn & "_EventCode On " & tn & " (EventCode)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not crc.Success Then
+                    RC.Success = False
+                    RC.ErrorContext = crc.ErrorContext
+                    Return RC
+                End If
 
                 ' A stored version of -1 is taken to mean tblSyncTables has no row for this name
                 ' yet, so one is inserted instead of updated.
                 If vrc.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tn & "',11)")
+                    crc = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tn & "',11)")
+                    If Not crc.Success Then
+                        RC.Success = False
+                        RC.ErrorContext = crc.ErrorContext
+                        Return RC
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=11 where TableName = '" & tn & "'")
+                    crc = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=11 where TableName = '" & tn & "'")
+                    If Not crc.Success Then
+                        RC.Success = False
+                        RC.ErrorContext = crc.ErrorContext
+                        Return RC
+                    End If
                 End If
 
                 ' False tells the caller the table was just created and holds no rows. True means
