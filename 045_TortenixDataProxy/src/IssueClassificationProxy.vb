@@ -84,15 +84,30 @@ Public Class IssueClassificationProxy
                     sql.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                     sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                     sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                    LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                    Dim CreateTable As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                    If Not CreateTable.Success Then
+                        reply.Success = False
+                        reply.ErrorContext = CreateTable.ErrorContext
+                        Return reply
+                    End If
 
                     ' A version of -1 means tblSyncTables has no row for this table yet, so one is
                     ' inserted. Any other value means the row exists and only its version is
                     ' changed.
                     If LocalVersionNo.ReplyObject = -1 Then
-                        LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & lTableName & "'," & TableVersionNo & ")")
+                        CreateTable = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & lTableName & "'," & TableVersionNo & ")")
+                        If Not CreateTable.Success Then
+                            reply.Success = False
+                            reply.ErrorContext = CreateTable.ErrorContext
+                            Return reply
+                        End If
                     Else
-                        LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVersionNo & " where TableName = '" & lTableName & "'")
+                        CreateTable = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVersionNo & " where TableName = '" & lTableName & "'")
+                        If Not CreateTable.Success Then
+                            reply.Success = False
+                            reply.ErrorContext = CreateTable.ErrorContext
+                            Return reply
+                        End If
                     End If
 
                     reply.ReplyObject = False
