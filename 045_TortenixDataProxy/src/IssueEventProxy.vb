@@ -70,19 +70,39 @@ Public Class IssueEventProxy
         sqlStatement.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         sqlStatement.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
 
-        LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        Dim LocalSQLCreateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        If LocalSQLCreateReply.Success = False Then
+          FunctionReturnValue.Success = False
+          FunctionReturnValue.ErrorContext = LocalSQLCreateReply.ErrorContext
+          Return FunctionReturnValue
+        End If
 
         sqlStatement = New StringBuilder
         sqlStatement.AppendLine("CREATE INDEX " & LocalTableName & "_IssueID On " & LocalTableName & " (IssueID)")
 
-        LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        LocalSQLCreateReply = LocalDatabase.ExecuteLocalSQL(sqlStatement.ToString)
+        If LocalSQLCreateReply.Success = False Then
+          FunctionReturnValue.Success = False
+          FunctionReturnValue.ErrorContext = LocalSQLCreateReply.ErrorContext
+          Return FunctionReturnValue
+        End If
 
         ' A version of -1 means tblSyncTables has no row for this table name yet, so the row is
         ' inserted instead of updated.
         If VersionNoReply.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "'," & TableVersionNo.ToString & ")")
+          LocalSQLCreateReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "'," & TableVersionNo.ToString & ")")
+          If LocalSQLCreateReply.Success = False Then
+            FunctionReturnValue.Success = False
+            FunctionReturnValue.ErrorContext = LocalSQLCreateReply.ErrorContext
+            Return FunctionReturnValue
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVersionNo.ToString & " where TableName = '" & LocalTableName & "'")
+          LocalSQLCreateReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & TableVersionNo.ToString & " where TableName = '" & LocalTableName & "'")
+          If LocalSQLCreateReply.Success = False Then
+            FunctionReturnValue.Success = False
+            FunctionReturnValue.ErrorContext = LocalSQLCreateReply.ErrorContext
+            Return FunctionReturnValue
+          End If
         End If
 
         FunctionReturnValue.ReplyObject = False
@@ -299,7 +319,7 @@ Public Class IssueEventProxy
             UpdateCmd.Parameters.AddWithValue("@AuthorZendevioID", m.AuthorZendevioID.ToString)
             UpdateCmd.Parameters.AddWithValue("@AuthorName", m.AuthorName)
             UpdateCmd.Parameters.AddWithValue("@IssueEventDetail", m.IssueEventDetail)
-            UpdateCmd.Parameters.AddWithValue("@IssueEventDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", m.IssueEventDateTime))
+            UpdateCmd.Parameters.AddWithValue("@IssueEventDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.IssueEventDateTime))
             UpdateCmd.Parameters.AddWithValue("@EventType", m.EventType)
 
             ' RecordInSync True means the row now matches the server: ModifiedDateTime is cleared
@@ -307,10 +327,10 @@ Public Class IssueEventProxy
             ' ModifiedDateTime is stamped and the model's own LastSyncDateTime is kept.
             If RecordInSync Then
               UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-              UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+              UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
             Else
-              UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
-              UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+              UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
+              UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
             End If
 
             Await UpdateCmd.ExecuteNonQueryAsync()
@@ -328,15 +348,15 @@ Public Class IssueEventProxy
             InsertCmd.Parameters.AddWithValue("@AuthorZendevioID", m.AuthorZendevioID.ToString)
             InsertCmd.Parameters.AddWithValue("@AuthorName", m.AuthorName)
             InsertCmd.Parameters.AddWithValue("@IssueEventDetail", m.IssueEventDetail)
-            InsertCmd.Parameters.AddWithValue("@IssueEventDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", m.IssueEventDateTime))
+            InsertCmd.Parameters.AddWithValue("@IssueEventDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.IssueEventDateTime))
             InsertCmd.Parameters.AddWithValue("@EventType", m.EventType)
 
             If RecordInSync Then
               InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-              InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+              InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
             Else
-              InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
-              InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", m.LastSyncDateTime))
+              InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
+              InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", m.LastSyncDateTime))
             End If
 
             Await InsertCmd.ExecuteNonQueryAsync()
