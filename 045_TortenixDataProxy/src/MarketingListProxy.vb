@@ -70,13 +70,28 @@ Partial Public Class MarketingListProxy
 				sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
 				sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
 				sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-				LocalDatabase.ExecuteLocalSQL(sb.ToString())
+				localserverreply = LocalDatabase.ExecuteLocalSQL(sb.ToString())
+				If localserverreply.Success = False Then
+					response.Success = False
+					response.ErrorContext = localserverreply.ErrorContext
+					return (response)
+				End If
 
 				
 				If VersionNoResponse.ReplyObject = -1 Then	
-					LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+					localserverreply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+					If localserverreply.Success = False Then
+						response.Success = False
+						response.ErrorContext = localserverreply.ErrorContext
+						return (response)
+					End If
 				Else
-					LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+					localserverreply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+					If localserverreply.Success = False Then
+						response.Success = False
+						response.ErrorContext = localserverreply.ErrorContext
+						return (response)
+					End If
 				End If
 				response.ReplyObject = False
 				'#########################################################################
