@@ -18,8 +18,8 @@ Public Class PupilSchoolProxy
     End Sub
     ''' <summary>
     ''' Ensures the local enrolment table exists at the required version, creating it and its
-    ''' indexes when needed. Returns Success False only when the version lookup, existence check or
-    ''' drop fails.
+    ''' indexes when needed. Returns Success False when the version lookup, existence check, drop
+    ''' or a create statement fails.
     ''' </summary>
     Public Function ValidateLocalTable(Optional ByVal UseMasterDatabase As Boolean = False) As ServerObjectReplyContext(Of Boolean)
         Dim _result As New ServerObjectReplyContext(Of Boolean) With
@@ -75,26 +75,51 @@ Public Class PupilSchoolProxy
                 sbCreateSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sbCreateSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sbCreateSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sbCreateSQL.ToString)
+                Dim _createTableResult = LocalDatabase.ExecuteLocalSQL(sbCreateSQL.ToString)
+                If Not _createTableResult.Success Then
+                    _result.Success = False
+                    _result.ErrorContext = _createTableResult.ErrorContext
+                    Return _result
+                End If
                 'now for pupil ID
                 sbCreateSQL = New StringBuilder
 
                 sbCreateSQL.AppendLine("CREATE INDEX " & strTableName & "_PupilID On " & strTableName & " (PupilID)")
-                LocalDatabase.ExecuteLocalSQL(sbCreateSQL.ToString)
+                _createTableResult = LocalDatabase.ExecuteLocalSQL(sbCreateSQL.ToString)
+                If Not _createTableResult.Success Then
+                    _result.Success = False
+                    _result.ErrorContext = _createTableResult.ErrorContext
+                    Return _result
+                End If
                 'now for school ID
                 sbCreateSQL = New StringBuilder
 
                 sbCreateSQL.AppendLine("CREATE INDEX " & strTableName & "_SchoolID On " & strTableName & " (SchoolID)")
-                LocalDatabase.ExecuteLocalSQL(sbCreateSQL.ToString)
+                _createTableResult = LocalDatabase.ExecuteLocalSQL(sbCreateSQL.ToString)
+                If Not _createTableResult.Success Then
+                    _result.Success = False
+                    _result.ErrorContext = _createTableResult.ErrorContext
+                    Return _result
+                End If
                 ' A version of -1 is treated as "no row in tblSyncTables yet", so a row is
                 ' inserted; any other mismatch already has a row and only its VersionNo is
                 ' updated.
                 If _versionNoResult.ReplyObject = -1 Then
                     'insert into the synctables
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & strTableName & "',1)")
+                    _createTableResult = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & strTableName & "',1)")
+                    If Not _createTableResult.Success Then
+                        _result.Success = False
+                        _result.ErrorContext = _createTableResult.ErrorContext
+                        Return _result
+                    End If
                 Else
                     'update the synctables
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & strTableName & "'")
+                    _createTableResult = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & strTableName & "'")
+                    If Not _createTableResult.Success Then
+                        _result.Success = False
+                        _result.ErrorContext = _createTableResult.ErrorContext
+                        Return _result
+                    End If
                 End If
                 ' False tells callers the table has just been created empty, as opposed to True
                 ' when it already existed at the required version.
@@ -266,7 +291,7 @@ Public Class PupilSchoolProxy
                         SqliteUpdate.Parameters.AddWithValue("@SchoolID", ProxyHelper.SetSQLiteNullable(_PupilSchoolModel.SchoolID, "Guid"))
                         SqliteUpdate.Parameters.AddWithValue("@PupilID", _PupilSchoolModel.PupilID.ToString)
                         SqliteUpdate.Parameters.AddWithValue("@EducationEstablishment", _PupilSchoolModel.EducationEstablishment)
-                        SqliteUpdate.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:MM}", _PupilSchoolModel.StartDate))
+                        SqliteUpdate.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:mm}", _PupilSchoolModel.StartDate))
                         SqliteUpdate.Parameters.AddWithValue("@EndDate", ProxyHelper.SetSQLiteNullable(_PupilSchoolModel.EndDate, "DateTime"))
 
                         ' When the record matches the server, ModifiedDateTime is cleared and the
@@ -274,10 +299,10 @@ Public Class PupilSchoolProxy
                         ' the model's own sync time.
                         If RecordInSync Then
                             SqliteUpdate.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            SqliteUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Now))
+                            SqliteUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Now))
                         Else
-                            SqliteUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Now))
-                            SqliteUpdate.Parameters.AddWithValue("@LastSyncDateTime", _PupilSchoolModel.LastSyncDateTime)
+                            SqliteUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Now))
+                            SqliteUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", _PupilSchoolModel.LastSyncDateTime))
                         End If
 
                         Await SqliteUpdate.ExecuteNonQueryAsync()
@@ -294,14 +319,14 @@ Public Class PupilSchoolProxy
                         SqliteInsert.Parameters.AddWithValue("@SchoolID", ProxyHelper.SetSQLiteNullable(_PupilSchoolModel.SchoolID, "Guid"))
                         SqliteInsert.Parameters.AddWithValue("@PupilID", _PupilSchoolModel.PupilID.ToString)
                         SqliteInsert.Parameters.AddWithValue("@EducationEstablishment", _PupilSchoolModel.EducationEstablishment)
-                        SqliteInsert.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:MM}", _PupilSchoolModel.StartDate))
+                        SqliteInsert.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:mm}", _PupilSchoolModel.StartDate))
                         SqliteInsert.Parameters.AddWithValue("@EndDate", ProxyHelper.SetSQLiteNullable(_PupilSchoolModel.EndDate, "DateTime"))
                         If RecordInSync Then
                             SqliteInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            SqliteInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Now))
+                            SqliteInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Now))
                         Else
-                            SqliteInsert.Parameters.AddWithValue("@ModifiedDateTime", Now)
-                            SqliteInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", _PupilSchoolModel.LastSyncDateTime))
+                            SqliteInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Now))
+                            SqliteInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", _PupilSchoolModel.LastSyncDateTime))
                         End If
                         Await SqliteInsert.ExecuteNonQueryAsync()
                     Catch ex As Exception
