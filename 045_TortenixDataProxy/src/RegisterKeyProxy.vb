@@ -42,7 +42,7 @@ Public Class RegisterKeyProxy
           If Not DropResults.Success Then
             rc.Success = DropResults.Success
             rc.ErrorContext = DropResults.ErrorContext
-            Return DirectCast(DropResults, ServerObjectReplyContext(Of Boolean))
+            Return rc
           End If
         End If
         'Build the script for create table
@@ -59,11 +59,26 @@ Public Class RegisterKeyProxy
         sql.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        Dim CreateResults = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If Not CreateResults.Success Then
+          rc.Success = CreateResults.Success
+          rc.ErrorContext = CreateResults.ErrorContext
+          Return rc
+        End If
         If LocalVersionResult.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{LocalTableName}',{VersionNo})")
+          CreateResults = LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{LocalTableName}',{VersionNo})")
+          If Not CreateResults.Success Then
+            rc.Success = CreateResults.Success
+            rc.ErrorContext = CreateResults.ErrorContext
+            Return rc
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={VersionNo} where TableName = '{LocalTableName}'")
+          CreateResults = LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={VersionNo} where TableName = '{LocalTableName}'")
+          If Not CreateResults.Success Then
+            rc.Success = CreateResults.Success
+            rc.ErrorContext = CreateResults.ErrorContext
+            Return rc
+          End If
         End If
         rc.ReplyObject = False
       End If
