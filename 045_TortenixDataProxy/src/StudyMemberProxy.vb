@@ -91,57 +91,122 @@ Partial Public Class StudyMemberProxy
                 sbSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sbSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sbSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                Dim cres = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                If cres.Success = False Then
+                    ronc.Success = False
+                    ronc.ErrorContext = cres.ErrorContext
+                    Return ronc
+                End If
 
                 ' SQLite index names are unique across the whole database, so each index name is
                 ' prefixed with the table name. This lets tblStudyMember and tblStudyMemberMaster
                 ' have separate indexes.
                 sbSQL = New StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Bursary2 On " & TableName & " (Bursary2)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                cres = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                If cres.Success = False Then
+                    ronc.Success = False
+                    ronc.ErrorContext = cres.ErrorContext
+                    Return ronc
+                End If
 
                 sbSQL = New StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_PreviousStudyMember On " & TableName & " (PreviousStudyMember)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                cres = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                If cres.Success = False Then
+                    ronc.Success = False
+                    ronc.ErrorContext = cres.ErrorContext
+                    Return ronc
+                End If
 
                 sbSQL = New StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Study On " & TableName & " (Study)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                cres = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                If cres.Success = False Then
+                    ronc.Success = False
+                    ronc.ErrorContext = cres.ErrorContext
+                    Return ronc
+                End If
 
                 sbSQL = New StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_InvoiceTransID On " & TableName & " (InvoiceTransID)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                cres = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                If cres.Success = False Then
+                    ronc.Success = False
+                    ronc.ErrorContext = cres.ErrorContext
+                    Return ronc
+                End If
 
                 sbSQL = New StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Debtor On " & TableName & " (Debtor)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                cres = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                If cres.Success = False Then
+                    ronc.Success = False
+                    ronc.ErrorContext = cres.ErrorContext
+                    Return ronc
+                End If
 
                 sbSQL = New StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_PupilID On " & TableName & " (PupilID)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                cres = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                If cres.Success = False Then
+                    ronc.Success = False
+                    ronc.ErrorContext = cres.ErrorContext
+                    Return ronc
+                End If
 
                 sbSQL = New StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_AuditionApplicant On " & TableName & " (AuditionApplicant)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                cres = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                If cres.Success = False Then
+                    ronc.Success = False
+                    ronc.ErrorContext = cres.ErrorContext
+                    Return ronc
+                End If
 
                 sbSQL = New StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_LeaveReason On " & TableName & " (LeaveReason)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                cres = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                If cres.Success = False Then
+                    ronc.Success = False
+                    ronc.ErrorContext = cres.ErrorContext
+                    Return ronc
+                End If
 
                 sbSQL = New StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_VATCode On " & TableName & " (VATCode)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                cres = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                If cres.Success = False Then
+                    ronc.Success = False
+                    ronc.ErrorContext = cres.ErrorContext
+                    Return ronc
+                End If
 
                 sbSQL = New StringBuilder
                 sbSQL.AppendLine("CREATE INDEX " & TableName & "_Bursary1 On " & TableName & " (Bursary1)")
-                LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                cres = LocalDatabase.ExecuteLocalSQL(sbSQL.ToString())
+                If cres.Success = False Then
+                    ronc.Success = False
+                    ronc.ErrorContext = cres.ErrorContext
+                    Return ronc
+                End If
 
                 ' A version of -1 is treated as meaning tblSyncTables has no row for this table,
                 ' so one is inserted. Otherwise the existing row is updated.
                 If tmpVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',19)")
+                    cres = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',19)")
+                    If cres.Success = False Then
+                        ronc.Success = False
+                        ronc.ErrorContext = cres.ErrorContext
+                        Return ronc
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=19 where TableName = '" & TableName & "'")
+                    cres = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=19 where TableName = '" & TableName & "'")
+                    If cres.Success = False Then
+                        ronc.Success = False
+                        ronc.ErrorContext = cres.ErrorContext
+                        Return ronc
+                    End If
                 End If
 
                 ' False tells the caller the table was just created and is empty. True means an
