@@ -58,12 +58,27 @@ Public Class TeacherContractProxy
                 Sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 Sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 Sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(Sb.ToString)
+                SRC2 = LocalDatabase.ExecuteLocalSQL(Sb.ToString)
+                If SRC2.Success = False Then
+                    SRC.Success = False
+                    SRC.ErrorContext = SRC2.ErrorContext
+                    Return SRC
+                End If
 
                 If LocalVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                    SRC2 = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & TableName & "',1)")
+                    If SRC2.Success = False Then
+                        SRC.Success = False
+                        SRC.ErrorContext = SRC2.ErrorContext
+                        Return SRC
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                    SRC2 = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & TableName & "'")
+                    If SRC2.Success = False Then
+                        SRC.Success = False
+                        SRC.ErrorContext = SRC2.ErrorContext
+                        Return SRC
+                    End If
                 End If
 
                 SRC.ReplyObject = False
@@ -211,10 +226,10 @@ Public Class TeacherContractProxy
 
                                 If RecordInSync Then
                                     UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                                 Else
-                                    UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
-                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", TeacherContractModel.LastSyncDateTime)
+                                    UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
+                                    UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", TeacherContractModel.LastSyncDateTime))
                                 End If
 
 
@@ -236,10 +251,10 @@ Public Class TeacherContractProxy
 
                                 If RecordInSync Then
                                     InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                                    InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+                                    InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                                 Else
-                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
-                                    InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", TeacherContractModel.LastSyncDateTime))
+                                    InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
+                                    InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", TeacherContractModel.LastSyncDateTime))
                                 End If
 
                                 Try
