@@ -84,52 +84,132 @@ Partial Public Class TuitionApplicantProxy
         sql.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        Dim crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If Not crc.Success Then
+          mrc.Success = False
+          mrc.ErrorContext = crc.ErrorContext
+          Return mrc
+        End If
         sql = New System.Text.StringBuilder
         sql.AppendLine("CREATE INDEX " & tableName & "_PupilID On " & tableName & " (PupilID)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If Not crc.Success Then
+          mrc.Success = False
+          mrc.ErrorContext = crc.ErrorContext
+          Return mrc
+        End If
         sql = New System.Text.StringBuilder
         sql.AppendLine("CREATE INDEX " & tableName & "_TeacherID On " & tableName & " (TeacherID)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If Not crc.Success Then
+          mrc.Success = False
+          mrc.ErrorContext = crc.ErrorContext
+          Return mrc
+        End If
         sql = New System.Text.StringBuilder
         sql.AppendLine("CREATE INDEX " & tableName & "_Booker On " & tableName & " (Booker)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If Not crc.Success Then
+          mrc.Success = False
+          mrc.ErrorContext = crc.ErrorContext
+          Return mrc
+        End If
         sql = New System.Text.StringBuilder
         sql.AppendLine("CREATE INDEX " & tableName & "_InterestSource On " & tableName & " (InterestSource)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If Not crc.Success Then
+          mrc.Success = False
+          mrc.ErrorContext = crc.ErrorContext
+          Return mrc
+        End If
         sql = New System.Text.StringBuilder
         sql.AppendLine("CREATE INDEX " & tableName & "_ProspectusItem On " & tableName & " (ProspectusItem)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If Not crc.Success Then
+          mrc.Success = False
+          mrc.ErrorContext = crc.ErrorContext
+          Return mrc
+        End If
         sql = New System.Text.StringBuilder
         sql.AppendLine("CREATE INDEX " & tableName & "_AdditionalInformationForm On " & tableName & " (AdditionalInformationForm)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If Not crc.Success Then
+          mrc.Success = False
+          mrc.ErrorContext = crc.ErrorContext
+          Return mrc
+        End If
         sql = New System.Text.StringBuilder
         sql.AppendLine("CREATE INDEX " & tableName & "_HireInformationForm On " & tableName & " (HireInformationForm)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If Not crc.Success Then
+          mrc.Success = False
+          mrc.ErrorContext = crc.ErrorContext
+          Return mrc
+        End If
         sql = New System.Text.StringBuilder
         sql.AppendLine("CREATE INDEX " & tableName & "_TuitionApplicant On " & tableName & " (TuitionApplicant)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If Not crc.Success Then
+          mrc.Success = False
+          mrc.ErrorContext = crc.ErrorContext
+          Return mrc
+        End If
         sql = New System.Text.StringBuilder
         sql.AppendLine("CREATE INDEX " & tableName & "_LeaveReason On " & tableName & " (LeaveReason)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If Not crc.Success Then
+          mrc.Success = False
+          mrc.ErrorContext = crc.ErrorContext
+          Return mrc
+        End If
         sql = New System.Text.StringBuilder
         sql.AppendLine("CREATE INDEX " & tableName & "_ServiceType On " & tableName & " (ServiceType)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If Not crc.Success Then
+          mrc.Success = False
+          mrc.ErrorContext = crc.ErrorContext
+          Return mrc
+        End If
         sql = New System.Text.StringBuilder
         sql.AppendLine("CREATE INDEX " & tableName & "_Debtor On " & tableName & " (Debtor)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If Not crc.Success Then
+          mrc.Success = False
+          mrc.ErrorContext = crc.ErrorContext
+          Return mrc
+        End If
         sql = New System.Text.StringBuilder
         sql.AppendLine("CREATE INDEX " & tableName & "_InvoiceTransID On " & tableName & " (InvoiceTransID)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If Not crc.Success Then
+          mrc.Success = False
+          mrc.ErrorContext = crc.ErrorContext
+          Return mrc
+        End If
         sql = New System.Text.StringBuilder
         sql.AppendLine("CREATE INDEX " & tableName & "_ActivityPlan On " & tableName & " (ActivityPlan)")
-        LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        crc = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+        If Not crc.Success Then
+          mrc.Success = False
+          mrc.ErrorContext = crc.ErrorContext
+          Return mrc
+        End If
         ' A stored version of -1 means there is no tblSyncTables row for this name, so one is
         ' inserted instead of updated.
         If mrcVersionNo.ReplyObject = -1 Then
-          LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tableName & "',11)")
+          crc = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tableName & "',11)")
+          If Not crc.Success Then
+            mrc.Success = False
+            mrc.ErrorContext = crc.ErrorContext
+            Return mrc
+          End If
         Else
-          LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=11 where TableName = '" & tableName & "'")
+          crc = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=11 where TableName = '" & tableName & "'")
+          If Not crc.Success Then
+            mrc.Success = False
+            mrc.ErrorContext = crc.ErrorContext
+            Return mrc
+          End If
         End If
         mrc.ReplyObject = False
       End If
