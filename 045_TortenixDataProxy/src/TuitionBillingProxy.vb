@@ -34,7 +34,7 @@ Public Class TuitionBillingProxy
                     If reply.Success = False Then
                         objReply.Success = False
                         objReply.ErrorContext = reply.ErrorContext
-                        Return CType(reply, ServerObjectReplyContext(Of Boolean))
+                        Return objReply
                     End If
                 End If
                 Dim strBuild As New Text.StringBuilder
@@ -64,36 +64,91 @@ Public Class TuitionBillingProxy
                 strBuild.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
 
                 strBuild.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                reply = LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                If reply.Success = False Then
+                    objReply.Success = False
+                    objReply.ErrorContext = reply.ErrorContext
+                    Return objReply
+                End If
                 strBuild = New Text.StringBuilder
                 strBuild.AppendLine("CREATE INDEX " & strTableName & "_Package On " & strTableName & " (Package)")
-                LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                reply = LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                If reply.Success = False Then
+                    objReply.Success = False
+                    objReply.ErrorContext = reply.ErrorContext
+                    Return objReply
+                End If
                 strBuild = New Text.StringBuilder
                 strBuild.AppendLine("CREATE INDEX " & strTableName & "_ActivityPlan On " & strTableName & " (ActivityPlan)")
-                LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                reply = LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                If reply.Success = False Then
+                    objReply.Success = False
+                    objReply.ErrorContext = reply.ErrorContext
+                    Return objReply
+                End If
                 strBuild = New Text.StringBuilder
                 strBuild.AppendLine("CREATE INDEX " & strTableName & "_Debtor On " & strTableName & " (Debtor)")
-                LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                reply = LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                If reply.Success = False Then
+                    objReply.Success = False
+                    objReply.ErrorContext = reply.ErrorContext
+                    Return objReply
+                End If
                 strBuild = New Text.StringBuilder
                 strBuild.AppendLine("CREATE INDEX " & strTableName & "_Bursary1 On " & strTableName & " (Bursary1)")
-                LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                reply = LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                If reply.Success = False Then
+                    objReply.Success = False
+                    objReply.ErrorContext = reply.ErrorContext
+                    Return objReply
+                End If
                 strBuild = New Text.StringBuilder
                 strBuild.AppendLine("CREATE INDEX " & strTableName & "_Bursary2 On " & strTableName & " (Bursary2)")
-                LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                reply = LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                If reply.Success = False Then
+                    objReply.Success = False
+                    objReply.ErrorContext = reply.ErrorContext
+                    Return objReply
+                End If
                 strBuild = New Text.StringBuilder
                 strBuild.AppendLine("CREATE INDEX " & strTableName & "_Remission On " & strTableName & " (Remission)")
-                LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                reply = LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                If reply.Success = False Then
+                    objReply.Success = False
+                    objReply.ErrorContext = reply.ErrorContext
+                    Return objReply
+                End If
                 strBuild = New Text.StringBuilder
                 strBuild.AppendLine("CREATE INDEX " & strTableName & "_TuitionApplicant On " & strTableName & " (TuitionApplicant)")
-                LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                reply = LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                If reply.Success = False Then
+                    objReply.Success = False
+                    objReply.ErrorContext = reply.ErrorContext
+                    Return objReply
+                End If
                 strBuild = New Text.StringBuilder
                 strBuild.AppendLine("CREATE INDEX " & strTableName & "_ActivityRate On " & strTableName & " (ActivityRate)")
-                LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                reply = LocalDatabase.ExecuteLocalSQL(strBuild.ToString)
+                If reply.Success = False Then
+                    objReply.Success = False
+                    objReply.ErrorContext = reply.ErrorContext
+                    Return objReply
+                End If
                 'Write the version number
                 If versionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & strTableName & "'," & neededVersionNo & ")")
+                    reply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & strTableName & "'," & neededVersionNo & ")")
+                    If reply.Success = False Then
+                        objReply.Success = False
+                        objReply.ErrorContext = reply.ErrorContext
+                        Return objReply
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & neededVersionNo & " where TableName = '" & strTableName & "'")
+                    reply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & neededVersionNo & " where TableName = '" & strTableName & "'")
+                    If reply.Success = False Then
+                        objReply.Success = False
+                        objReply.ErrorContext = reply.ErrorContext
+                        Return objReply
+                    End If
                 End If
                 objReply.ReplyObject = False
             End If
@@ -343,7 +398,7 @@ left join tblActivityPlan on tblActivityPlan.ActivityPlan=tblTuitionBilling.Acti
                             cmdUpdate.Parameters.AddWithValue("@TuitionApplicant", syncTuitionBillingModel.TuitionApplicant.ToString)
                             cmdUpdate.Parameters.AddWithValue("@ActivityPlan", ProxyHelper.SetSQLiteNullable(syncTuitionBillingModel.ActivityPlan, "Guid"))
                             cmdUpdate.Parameters.AddWithValue("@ActivityRate", syncTuitionBillingModel.ActivityRate.ToString)
-                            cmdUpdate.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:MM}", syncTuitionBillingModel.StartDate))
+                            cmdUpdate.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:mm}", syncTuitionBillingModel.StartDate))
                             cmdUpdate.Parameters.AddWithValue("@EndDate", ProxyHelper.SetSQLiteNullable(syncTuitionBillingModel.EndDate, "DateTime"))
                             cmdUpdate.Parameters.AddWithValue("@AcademicYear", syncTuitionBillingModel.AcademicYear.ToString)
                             cmdUpdate.Parameters.AddWithValue("@Debtor", syncTuitionBillingModel.Debtor.ToString)
@@ -362,10 +417,10 @@ left join tblActivityPlan on tblActivityPlan.ActivityPlan=tblTuitionBilling.Acti
                             cmdUpdate.Parameters.AddWithValue("@Package", ProxyHelper.SetSQLiteNullable(syncTuitionBillingModel.Package, "Guid"))
                             If RecordInSync Then
                                 cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             Else
-                                cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
-                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", syncTuitionBillingModel.LastSyncDateTime)
+                                cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
+                                cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncTuitionBillingModel.LastSyncDateTime))
                             End If
                             Await cmdUpdate.ExecuteNonQueryAsync()
                         Catch ex As Exception
@@ -382,7 +437,7 @@ left join tblActivityPlan on tblActivityPlan.ActivityPlan=tblTuitionBilling.Acti
                             cmdInsert.Parameters.AddWithValue("@TuitionApplicant", syncTuitionBillingModel.TuitionApplicant.ToString)
                             cmdInsert.Parameters.AddWithValue("@ActivityPlan", ProxyHelper.SetSQLiteNullable(syncTuitionBillingModel.ActivityPlan, "Guid"))
                             cmdInsert.Parameters.AddWithValue("@ActivityRate", syncTuitionBillingModel.ActivityRate.ToString)
-                            cmdInsert.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:MM}", syncTuitionBillingModel.StartDate))
+                            cmdInsert.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:mm}", syncTuitionBillingModel.StartDate))
                             cmdInsert.Parameters.AddWithValue("@EndDate", ProxyHelper.SetSQLiteNullable(syncTuitionBillingModel.EndDate, "DateTime"))
                             cmdInsert.Parameters.AddWithValue("@AcademicYear", syncTuitionBillingModel.AcademicYear.ToString)
                             cmdInsert.Parameters.AddWithValue("@Debtor", syncTuitionBillingModel.Debtor.ToString)
@@ -401,10 +456,10 @@ left join tblActivityPlan on tblActivityPlan.ActivityPlan=tblTuitionBilling.Acti
                             cmdInsert.Parameters.AddWithValue("@Package", ProxyHelper.SetSQLiteNullable(syncTuitionBillingModel.Package, "Guid"))
                             If RecordInSync Then
                                 cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                                cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+                                cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                             Else
-                                cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
-                                cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", syncTuitionBillingModel.LastSyncDateTime))
+                                cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
+                                cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncTuitionBillingModel.LastSyncDateTime))
                             End If
                             Await cmdInsert.ExecuteNonQueryAsync
                         Catch ex As Exception
