@@ -79,52 +79,112 @@ Partial Public Class VisionAssignmentProxy
                 sql.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sql.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sql.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                Dim createTableContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createTableContext.Success Then
+                    Context.Success = False
+                    Context.ErrorContext = createTableContext.ErrorContext
+                    Return Context
+                End If
 
                 'Build Indexes
                 sql = New StringBuilder
                 sql.AppendLine($"CREATE INDEX {ObjectName}_TeacherID On {ObjectName} (TeacherID)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createTableContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createTableContext.Success Then
+                    Context.Success = False
+                    Context.ErrorContext = createTableContext.ErrorContext
+                    Return Context
+                End If
 
                 sql = New StringBuilder
                 sql.AppendLine($"CREATE INDEX {ObjectName}_Moderator On {ObjectName} (Moderator)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createTableContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createTableContext.Success Then
+                    Context.Success = False
+                    Context.ErrorContext = createTableContext.ErrorContext
+                    Return Context
+                End If
 
                 sql = New StringBuilder
                 sql.AppendLine($"CREATE INDEX {ObjectName}_Partner On {ObjectName} (Partner)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createTableContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createTableContext.Success Then
+                    Context.Success = False
+                    Context.ErrorContext = createTableContext.ErrorContext
+                    Return Context
+                End If
 
                 sql = New StringBuilder
                 sql.AppendLine($"CREATE INDEX {ObjectName}_VisionWorkflow On {ObjectName} (VisionWorkflow)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createTableContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createTableContext.Success Then
+                    Context.Success = False
+                    Context.ErrorContext = createTableContext.ErrorContext
+                    Return Context
+                End If
 
                 sql = New StringBuilder
                 sql.AppendLine($"CREATE INDEX {ObjectName}_VisionPeriod On {ObjectName} (VisionPeriod)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createTableContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createTableContext.Success Then
+                    Context.Success = False
+                    Context.ErrorContext = createTableContext.ErrorContext
+                    Return Context
+                End If
 
                 sql = New StringBuilder
                 ' These composite indexes pair VisionPeriod with the same keys the server lookups
                 ' below take: workflow, teacher, partner and moderator.
                 sql.AppendLine($"CREATE INDEX {ObjectName}_VisionPeriodVisionWorkflow On {ObjectName} (VisionPeriod,VisionWorkflow)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createTableContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createTableContext.Success Then
+                    Context.Success = False
+                    Context.ErrorContext = createTableContext.ErrorContext
+                    Return Context
+                End If
 
                 sql = New StringBuilder
                 sql.AppendLine($"CREATE INDEX {ObjectName}_VisionPeriodTeacherID On {ObjectName} (VisionPeriod,TeacherID)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createTableContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createTableContext.Success Then
+                    Context.Success = False
+                    Context.ErrorContext = createTableContext.ErrorContext
+                    Return Context
+                End If
 
                 sql = New StringBuilder
                 sql.AppendLine($"CREATE INDEX {ObjectName}_VisionPeriodPartner On {ObjectName} (VisionPeriod,Partner)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createTableContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createTableContext.Success Then
+                    Context.Success = False
+                    Context.ErrorContext = createTableContext.ErrorContext
+                    Return Context
+                End If
 
                 sql = New StringBuilder
                 sql.AppendLine($"CREATE INDEX {ObjectName}_VisionPeriodModerator On {ObjectName} (VisionPeriod,Moderator)")
-                LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                createTableContext = LocalDatabase.ExecuteLocalSQL(sql.ToString)
+                If Not createTableContext.Success Then
+                    Context.Success = False
+                    Context.ErrorContext = createTableContext.ErrorContext
+                    Return Context
+                End If
 
                 'Add Table to SyncTables
                 If islocalVersionNo.ReplyObject = -1 Then
-                    LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{ObjectName}',{NewVersionNo})")
+                    createTableContext = LocalDatabase.ExecuteLocalSQL($"Insert into tblSyncTables values ('{ObjectName}',{NewVersionNo})")
+                    If Not createTableContext.Success Then
+                        Context.Success = False
+                        Context.ErrorContext = createTableContext.ErrorContext
+                        Return Context
+                    End If
                 Else
-                    LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={NewVersionNo} where TableName = '{ObjectName}'")
+                    createTableContext = LocalDatabase.ExecuteLocalSQL($"Update tblSyncTables Set VersionNo={NewVersionNo} where TableName = '{ObjectName}'")
+                    If Not createTableContext.Success Then
+                        Context.Success = False
+                        Context.ErrorContext = createTableContext.ErrorContext
+                        Return Context
+                    End If
                 End If
 
                 ' False tells the caller the table was just created empty, while True means an
