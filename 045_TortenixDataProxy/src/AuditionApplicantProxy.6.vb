@@ -94,7 +94,7 @@ Partial Public Class AuditionApplicantProxy
                         lvUpdateCmd.Parameters.AddWithValue("@Status", lvSyncAuditionApplicantModel.Status)
                         lvUpdateCmd.Parameters.AddWithValue("@Experience", lvSyncAuditionApplicantModel.Experience)
                         lvUpdateCmd.Parameters.AddWithValue("@Reason", lvSyncAuditionApplicantModel.Reason)
-                        lvUpdateCmd.Parameters.AddWithValue("@ApplicationDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", lvSyncAuditionApplicantModel.ApplicationDateTime))
+                        lvUpdateCmd.Parameters.AddWithValue("@ApplicationDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", lvSyncAuditionApplicantModel.ApplicationDateTime))
                         lvUpdateCmd.Parameters.AddWithValue("@ApplicationRef", lvSyncAuditionApplicantModel.ApplicationRef)
                         lvUpdateCmd.Parameters.AddWithValue("@Fee", lvSyncAuditionApplicantModel.Fee)
                         lvUpdateCmd.Parameters.AddWithValue("@DiscountCodeID", ProxyHelper.SetSQLiteNullable(lvSyncAuditionApplicantModel.DiscountCodeID, "Guid"))
@@ -125,10 +125,10 @@ Partial Public Class AuditionApplicantProxy
                         ' LastSyncDateTime is kept.
                         If RecordInSync = True Then
                             lvUpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            lvUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+                            lvUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            lvUpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
-                            lvUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", lvSyncAuditionApplicantModel.LastSyncDateTime)
+                            lvUpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
+                            lvUpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", lvSyncAuditionApplicantModel.LastSyncDateTime))
                         End If
 
                         ' The update's row count is not checked. If the row has disappeared since
@@ -153,7 +153,7 @@ Partial Public Class AuditionApplicantProxy
                         lvInsertCmd.Parameters.AddWithValue("@Status", lvSyncAuditionApplicantModel.Status)
                         lvInsertCmd.Parameters.AddWithValue("@Experience", lvSyncAuditionApplicantModel.Experience)
                         lvInsertCmd.Parameters.AddWithValue("@Reason", lvSyncAuditionApplicantModel.Reason)
-                        lvInsertCmd.Parameters.AddWithValue("@ApplicationDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", lvSyncAuditionApplicantModel.ApplicationDateTime))
+                        lvInsertCmd.Parameters.AddWithValue("@ApplicationDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", lvSyncAuditionApplicantModel.ApplicationDateTime))
                         lvInsertCmd.Parameters.AddWithValue("@ApplicationRef", lvSyncAuditionApplicantModel.ApplicationRef)
                         lvInsertCmd.Parameters.AddWithValue("@Fee", lvSyncAuditionApplicantModel.Fee)
                         lvInsertCmd.Parameters.AddWithValue("@DiscountCodeID", ProxyHelper.SetSQLiteNullable(lvSyncAuditionApplicantModel.DiscountCodeID, "Guid"))
@@ -182,10 +182,10 @@ Partial Public Class AuditionApplicantProxy
                         ' matches the update branch.
                         If RecordInSync = True Then
                             lvInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            lvInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+                            lvInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            lvInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
-                            lvInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", lvSyncAuditionApplicantModel.LastSyncDateTime))
+                            lvInsertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
+                            lvInsertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", lvSyncAuditionApplicantModel.LastSyncDateTime))
                         End If
 
                         Await lvInsertCmd.ExecuteNonQueryAsync
