@@ -123,8 +123,8 @@ Partial Public Class AuditionProxy
                         insertCmd.Parameters.AddWithValue("@AuditionDsc", auditionItem.AuditionDsc)
                         insertCmd.Parameters.AddWithValue("@AuditionCode", auditionItem.AuditionCode)
                         insertCmd.Parameters.AddWithValue("@ServiceType", auditionItem.ServiceType.ToString)
-                        insertCmd.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:MM}", auditionItem.StartDate))
-                        insertCmd.Parameters.AddWithValue("@EndDate", String.Format("{0:yyyy-MM-dd HH:MM}", auditionItem.EndDate))
+                        insertCmd.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:mm}", auditionItem.StartDate))
+                        insertCmd.Parameters.AddWithValue("@EndDate", String.Format("{0:yyyy-MM-dd HH:mm}", auditionItem.EndDate))
                         insertCmd.Parameters.AddWithValue("@FullDsc", auditionItem.FullDsc)
                         insertCmd.Parameters.AddWithValue("@Audience", auditionItem.Audience)
                         ' Nullable Guid and DateTime fields go through SetSQLiteNullable rather
@@ -144,8 +144,8 @@ Partial Public Class AuditionProxy
                         insertCmd.Parameters.AddWithValue("@EvidenceDsc", auditionItem.EvidenceDsc)
                         insertCmd.Parameters.AddWithValue("@RequestExperience", auditionItem.RequestExperience)
                         insertCmd.Parameters.AddWithValue("@RequestReason", auditionItem.RequestReason)
-                        insertCmd.Parameters.AddWithValue("@OpenDate", String.Format("{0:yyyy-MM-dd HH:MM}", auditionItem.OpenDate))
-                        insertCmd.Parameters.AddWithValue("@CloseDate", String.Format("{0:yyyy-MM-dd HH:MM}", auditionItem.CloseDate))
+                        insertCmd.Parameters.AddWithValue("@OpenDate", String.Format("{0:yyyy-MM-dd HH:mm}", auditionItem.OpenDate))
+                        insertCmd.Parameters.AddWithValue("@CloseDate", String.Format("{0:yyyy-MM-dd HH:mm}", auditionItem.CloseDate))
                         insertCmd.Parameters.AddWithValue("@CourseStartDate", ProxyHelper.SetSQLiteNullable(auditionItem.CourseStartDate, "DateTime"))
                         insertCmd.Parameters.AddWithValue("@AuditionResultForm", ProxyHelper.SetSQLiteNullable(auditionItem.AuditionResultForm, "Guid"))
                         insertCmd.Parameters.AddWithValue("@ImageExists", auditionItem.ImageExists)
@@ -156,10 +156,10 @@ Partial Public Class AuditionProxy
                         ' and the item's own LastSyncDateTime is kept.
                         If RecordInSync = True Then
                             insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
+                            insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            insertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
-                            insertCmd.Parameters.AddWithValue("@LastSyncDateTime", auditionItem.LastSyncDateTime)
+                            insertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
+                            insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", auditionItem.LastSyncDateTime))
                         End If
                         ' An UPDATE that matches no row completes without error and is not
                         ' reported.
@@ -180,8 +180,8 @@ Partial Public Class AuditionProxy
                         insertFirstTimeCmd.Parameters.AddWithValue("@AuditionDsc", auditionItem.AuditionDsc)
                         insertFirstTimeCmd.Parameters.AddWithValue("@AuditionCode", auditionItem.AuditionCode)
                         insertFirstTimeCmd.Parameters.AddWithValue("@ServiceType", auditionItem.ServiceType.ToString)
-                        insertFirstTimeCmd.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:MM}", auditionItem.StartDate))
-                        insertFirstTimeCmd.Parameters.AddWithValue("@EndDate", String.Format("{0:yyyy-MM-dd HH:MM}", auditionItem.EndDate))
+                        insertFirstTimeCmd.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:mm}", auditionItem.StartDate))
+                        insertFirstTimeCmd.Parameters.AddWithValue("@EndDate", String.Format("{0:yyyy-MM-dd HH:mm}", auditionItem.EndDate))
                         insertFirstTimeCmd.Parameters.AddWithValue("@FullDsc", auditionItem.FullDsc)
                         insertFirstTimeCmd.Parameters.AddWithValue("@Audience", auditionItem.Audience)
                         insertFirstTimeCmd.Parameters.AddWithValue("@ActivitySection", ProxyHelper.SetSQLiteNullable(auditionItem.ActivitySection, "Guid"))
@@ -199,18 +199,18 @@ Partial Public Class AuditionProxy
                         insertFirstTimeCmd.Parameters.AddWithValue("@EvidenceDsc", auditionItem.EvidenceDsc)
                         insertFirstTimeCmd.Parameters.AddWithValue("@RequestExperience", auditionItem.RequestExperience)
                         insertFirstTimeCmd.Parameters.AddWithValue("@RequestReason", auditionItem.RequestReason)
-                        insertFirstTimeCmd.Parameters.AddWithValue("@OpenDate", String.Format("{0:yyyy-MM-dd HH:MM}", auditionItem.OpenDate))
-                        insertFirstTimeCmd.Parameters.AddWithValue("@CloseDate", String.Format("{0:yyyy-MM-dd HH:MM}", auditionItem.CloseDate))
+                        insertFirstTimeCmd.Parameters.AddWithValue("@OpenDate", String.Format("{0:yyyy-MM-dd HH:mm}", auditionItem.OpenDate))
+                        insertFirstTimeCmd.Parameters.AddWithValue("@CloseDate", String.Format("{0:yyyy-MM-dd HH:mm}", auditionItem.CloseDate))
                         insertFirstTimeCmd.Parameters.AddWithValue("@CourseStartDate", ProxyHelper.SetSQLiteNullable(auditionItem.CourseStartDate, "DateTime"))
                         insertFirstTimeCmd.Parameters.AddWithValue("@AuditionResultForm", ProxyHelper.SetSQLiteNullable(auditionItem.AuditionResultForm, "Guid"))
                         insertFirstTimeCmd.Parameters.AddWithValue("@ImageExists", auditionItem.ImageExists)
                         insertFirstTimeCmd.Parameters.AddWithValue("@Archive", auditionItem.Archive)
                         If RecordInSync = True Then
                             insertFirstTimeCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            insertFirstTimeCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
+                            insertFirstTimeCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            insertFirstTimeCmd.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
-                            insertFirstTimeCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", auditionItem.LastSyncDateTime))
+                            insertFirstTimeCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
+                            insertFirstTimeCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", auditionItem.LastSyncDateTime))
                         End If
                         Await insertFirstTimeCmd.ExecuteNonQueryAsync()
                     Catch ex As Exception
