@@ -94,8 +94,8 @@ Partial Public Class EventProxy
                             ' Dates are bound as text built from a format pattern, so both
                             ' branches must use the same pattern for stored values to stay
                             ' comparable.
-                            .AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:MM}", syncEventModel.StartDate))
-                            .AddWithValue("@EndDate", String.Format("{0:yyyy-MM-dd HH:MM}", syncEventModel.EndDate))
+                            .AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:mm}", syncEventModel.StartDate))
+                            .AddWithValue("@EndDate", String.Format("{0:yyyy-MM-dd HH:mm}", syncEventModel.EndDate))
                             .AddWithValue("@Frequency", syncEventModel.Frequency)
                             .AddWithValue("@FullDsc", syncEventModel.FullDsc)
                             .AddWithValue("@Audience", syncEventModel.Audience)
@@ -124,10 +124,10 @@ Partial Public Class EventProxy
                             .AddWithValue("@EvidenceRequired", syncEventModel.EvidenceRequired)
                             .AddWithValue("@EvidenceDsc", syncEventModel.EvidenceDsc)
                             .AddWithValue("@PrimaryTeacherID", ProxyHelper.SetSQLiteNullable(syncEventModel.PrimaryTeacherID, "Guid"))
-                            .AddWithValue("@OpenDate", String.Format("{0:yyyy-MM-dd HH:MM}", syncEventModel.OpenDate))
-                            .AddWithValue("@CloseDate", String.Format("{0:yyyy-MM-dd HH:MM}", syncEventModel.CloseDate))
+                            .AddWithValue("@OpenDate", String.Format("{0:yyyy-MM-dd HH:mm}", syncEventModel.OpenDate))
+                            .AddWithValue("@CloseDate", String.Format("{0:yyyy-MM-dd HH:mm}", syncEventModel.CloseDate))
                             .AddWithValue("@OfferInstallments", syncEventModel.OfferInstallments)
-                            .AddWithValue("@PaymentDueBy", String.Format("{0:yyyy-MM-dd HH:MM}", syncEventModel.PaymentDueBy))
+                            .AddWithValue("@PaymentDueBy", String.Format("{0:yyyy-MM-dd HH:mm}", syncEventModel.PaymentDueBy))
                             .AddWithValue("@RequestExperience", syncEventModel.RequestExperience)
                             .AddWithValue("@RequestReason", syncEventModel.RequestReason)
                             .AddWithValue("@ImageExists", syncEventModel.ImageExists)
@@ -139,10 +139,10 @@ Partial Public Class EventProxy
                             ' as locally changed, and the model's own LastSyncDateTime is kept.
                             If RecordInSync Then
                                 .AddWithValue("@ModifiedDateTime", DBNull.Value)
-                                .AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
+                                .AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             Else
-                                .AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
-                                .AddWithValue("@LastSyncDateTime", syncEventModel.LastSyncDateTime)
+                                .AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
+                                .AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncEventModel.LastSyncDateTime))
 
                             End If
                         End With
@@ -170,8 +170,8 @@ Partial Public Class EventProxy
                             .AddWithValue("@CentreID", syncEventModel.CentreID.ToString)
                             .AddWithValue("@VenueDsc", syncEventModel.VenueDsc)
                             .AddWithValue("@VenueRoom", ProxyHelper.SetSQLiteNullable(syncEventModel.VenueRoom, "Guid"))
-                            .AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:MM}", syncEventModel.StartDate))
-                            .AddWithValue("@EndDate", String.Format("{0:yyyy-MM-dd HH:MM}", syncEventModel.EndDate))
+                            .AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:mm}", syncEventModel.StartDate))
+                            .AddWithValue("@EndDate", String.Format("{0:yyyy-MM-dd HH:mm}", syncEventModel.EndDate))
                             .AddWithValue("@Frequency", syncEventModel.Frequency)
                             .AddWithValue("@FullDsc", syncEventModel.FullDsc)
                             .AddWithValue("@Audience", syncEventModel.Audience)
@@ -200,10 +200,10 @@ Partial Public Class EventProxy
                             .AddWithValue("@EvidenceRequired", syncEventModel.EvidenceRequired)
                             .AddWithValue("@EvidenceDsc", syncEventModel.EvidenceDsc)
                             .AddWithValue("@PrimaryTeacherID", ProxyHelper.SetSQLiteNullable(syncEventModel.PrimaryTeacherID, "Guid"))
-                            .AddWithValue("@OpenDate", String.Format("{0:yyyy-MM-dd HH:MM}", syncEventModel.OpenDate))
-                            .AddWithValue("@CloseDate", String.Format("{0:yyyy-MM-dd HH:MM}", syncEventModel.CloseDate))
+                            .AddWithValue("@OpenDate", String.Format("{0:yyyy-MM-dd HH:mm}", syncEventModel.OpenDate))
+                            .AddWithValue("@CloseDate", String.Format("{0:yyyy-MM-dd HH:mm}", syncEventModel.CloseDate))
                             .AddWithValue("@OfferInstallments", syncEventModel.OfferInstallments)
-                            .AddWithValue("@PaymentDueBy", String.Format("{0:yyyy-MM-dd HH:MM}", syncEventModel.PaymentDueBy))
+                            .AddWithValue("@PaymentDueBy", String.Format("{0:yyyy-MM-dd HH:mm}", syncEventModel.PaymentDueBy))
                             .AddWithValue("@RequestExperience", syncEventModel.RequestExperience)
                             .AddWithValue("@RequestReason", syncEventModel.RequestReason)
                             .AddWithValue("@ImageExists", syncEventModel.ImageExists)
@@ -213,10 +213,10 @@ Partial Public Class EventProxy
                             ' row gets the same sync state whether it was inserted or updated.
                             If RecordInSync Then
                                 .AddWithValue("@ModifiedDateTime", DBNull.Value)
-                                .AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
+                                .AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             Else
-                                .AddWithValue("@ModifiedDateTime", DateTime.Now)
-                                .AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", syncEventModel.LastSyncDateTime))
+                                .AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
+                                .AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncEventModel.LastSyncDateTime))
                             End If
 
                         End With
