@@ -92,7 +92,7 @@ Partial Public Class ExamSessionApplicantProxy
                         ' bound as text.
                         UpdateToLocalDB.Parameters.AddWithValue("@InvoiceTransID", ProxyHelper.SetSQLiteNullable(objExamSessionApplicant.InvoiceTransID, "Guid"))
                         UpdateToLocalDB.Parameters.AddWithValue("@Status", objExamSessionApplicant.Status)
-                        UpdateToLocalDB.Parameters.AddWithValue("@ApplicationDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", objExamSessionApplicant.ApplicationDateTime))
+                        UpdateToLocalDB.Parameters.AddWithValue("@ApplicationDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", objExamSessionApplicant.ApplicationDateTime))
                         UpdateToLocalDB.Parameters.AddWithValue("@ApplicationRef", objExamSessionApplicant.ApplicationRef)
                         UpdateToLocalDB.Parameters.AddWithValue("@Fee", objExamSessionApplicant.Fee)
                         UpdateToLocalDB.Parameters.AddWithValue("@DiscountCodeID", ProxyHelper.SetSQLiteNullable(objExamSessionApplicant.DiscountCodeID, "Guid"))
@@ -136,10 +136,10 @@ Partial Public Class ExamSessionApplicantProxy
                         ' locally since its last sync.
                         If RecordInSync Then
                             UpdateToLocalDB.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            UpdateToLocalDB.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
+                            UpdateToLocalDB.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            UpdateToLocalDB.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
-                            UpdateToLocalDB.Parameters.AddWithValue("@LastSyncDateTime", objExamSessionApplicant.LastSyncDateTime)
+                            UpdateToLocalDB.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
+                            UpdateToLocalDB.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", objExamSessionApplicant.LastSyncDateTime))
                         End If
                         ' The affected row count is not checked. The lookup above already
                         ' established that the row exists.
@@ -162,7 +162,7 @@ Partial Public Class ExamSessionApplicantProxy
                         AddToLocalDB.Parameters.AddWithValue("@Booker", objExamSessionApplicant.Booker.ToString())
                         AddToLocalDB.Parameters.AddWithValue("@InvoiceTransID", ProxyHelper.SetSQLiteNullable(objExamSessionApplicant.InvoiceTransID, "Guid"))
                         AddToLocalDB.Parameters.AddWithValue("@Status", objExamSessionApplicant.Status)
-                        AddToLocalDB.Parameters.AddWithValue("@ApplicationDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", objExamSessionApplicant.ApplicationDateTime))
+                        AddToLocalDB.Parameters.AddWithValue("@ApplicationDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", objExamSessionApplicant.ApplicationDateTime))
                         AddToLocalDB.Parameters.AddWithValue("@ApplicationRef", objExamSessionApplicant.ApplicationRef)
                         AddToLocalDB.Parameters.AddWithValue("@Fee", objExamSessionApplicant.Fee)
                         AddToLocalDB.Parameters.AddWithValue("@DiscountCodeID", ProxyHelper.SetSQLiteNullable(objExamSessionApplicant.DiscountCodeID, "Guid"))
@@ -202,10 +202,10 @@ Partial Public Class ExamSessionApplicantProxy
                         ' changing how sync state is recorded.
                         If RecordInSync Then
                             AddToLocalDB.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            AddToLocalDB.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
+                            AddToLocalDB.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            AddToLocalDB.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
-                            AddToLocalDB.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", objExamSessionApplicant.LastSyncDateTime))
+                            AddToLocalDB.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
+                            AddToLocalDB.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", objExamSessionApplicant.LastSyncDateTime))
                         End If
                         Await AddToLocalDB.ExecuteNonQueryAsync()
                     Catch ex As Exception
