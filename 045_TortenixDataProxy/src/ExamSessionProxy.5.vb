@@ -83,8 +83,8 @@ Partial Public Class ExamSessionProxy
                         updateCmd.Parameters.AddWithValue("@ExamSessionDsc", rvSyncItem.ExamSessionDsc)
                         updateCmd.Parameters.AddWithValue("@ExamSessionCode", rvSyncItem.ExamSessionCode)
                         updateCmd.Parameters.AddWithValue("@ServiceType", rvSyncItem.ServiceType.ToString)
-                        updateCmd.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:MM}", rvSyncItem.StartDate))
-                        updateCmd.Parameters.AddWithValue("@EndDate", String.Format("{0:yyyy-MM-dd HH:MM}", rvSyncItem.EndDate))
+                        updateCmd.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:mm}", rvSyncItem.StartDate))
+                        updateCmd.Parameters.AddWithValue("@EndDate", String.Format("{0:yyyy-MM-dd HH:mm}", rvSyncItem.EndDate))
                         updateCmd.Parameters.AddWithValue("@FullDsc", rvSyncItem.FullDsc)
                         updateCmd.Parameters.AddWithValue("@Audience", rvSyncItem.Audience)
                         updateCmd.Parameters.AddWithValue("@ActivitySection", ProxyHelper.SetSQLiteNullable(rvSyncItem.ActivitySection, "Guid"))
@@ -97,8 +97,8 @@ Partial Public Class ExamSessionProxy
                         updateCmd.Parameters.AddWithValue("@ExamBoard", rvSyncItem.ExamBoard.ToString)
                         updateCmd.Parameters.AddWithValue("@VATCode", rvSyncItem.VATCode.ToString)
                         updateCmd.Parameters.AddWithValue("@AdditionalInformationForm", ProxyHelper.SetSQLiteNullable(rvSyncItem.AdditionalInformationForm, "Guid"))
-                        updateCmd.Parameters.AddWithValue("@OpenDate", String.Format("{0:yyyy-MM-dd HH:MM}", rvSyncItem.OpenDate))
-                        updateCmd.Parameters.AddWithValue("@CloseDate", String.Format("{0:yyyy-MM-dd HH:MM}", rvSyncItem.CloseDate))
+                        updateCmd.Parameters.AddWithValue("@OpenDate", String.Format("{0:yyyy-MM-dd HH:mm}", rvSyncItem.OpenDate))
+                        updateCmd.Parameters.AddWithValue("@CloseDate", String.Format("{0:yyyy-MM-dd HH:mm}", rvSyncItem.CloseDate))
                         updateCmd.Parameters.AddWithValue("@RequestSubject", rvSyncItem.RequestSubject)
                         updateCmd.Parameters.AddWithValue("@RequestGrade", rvSyncItem.RequestGrade)
                         updateCmd.Parameters.AddWithValue("@RequestTimeSlot", rvSyncItem.RequestTimeSlot)
@@ -115,10 +115,10 @@ Partial Public Class ExamSessionProxy
                         ' LastSyncDateTime is kept.
                         If RecordInSync Then
                             updateCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+                            updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
-                            updateCmd.Parameters.AddWithValue("@LastSyncDateTime", rvSyncItem.LastSyncDateTime)
+                            updateCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
+                            updateCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", rvSyncItem.LastSyncDateTime))
                         End If
 
                         ' An update that matches no row raises no error.
@@ -137,8 +137,8 @@ Partial Public Class ExamSessionProxy
                         insertCmd.Parameters.AddWithValue("@ExamSessionDsc", rvSyncItem.ExamSessionDsc)
                         insertCmd.Parameters.AddWithValue("@ExamSessionCode", rvSyncItem.ExamSessionCode)
                         insertCmd.Parameters.AddWithValue("@ServiceType", rvSyncItem.ServiceType.ToString)
-                        insertCmd.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:MM}", rvSyncItem.StartDate))
-                        insertCmd.Parameters.AddWithValue("@EndDate", String.Format("{0:yyyy-MM-dd HH:MM}", rvSyncItem.EndDate))
+                        insertCmd.Parameters.AddWithValue("@StartDate", String.Format("{0:yyyy-MM-dd HH:mm}", rvSyncItem.StartDate))
+                        insertCmd.Parameters.AddWithValue("@EndDate", String.Format("{0:yyyy-MM-dd HH:mm}", rvSyncItem.EndDate))
                         insertCmd.Parameters.AddWithValue("@FullDsc", rvSyncItem.FullDsc)
                         insertCmd.Parameters.AddWithValue("@Audience", rvSyncItem.Audience)
                         insertCmd.Parameters.AddWithValue("@ActivitySection", ProxyHelper.SetSQLiteNullable(rvSyncItem.ActivitySection, "Guid"))
@@ -151,8 +151,8 @@ Partial Public Class ExamSessionProxy
                         insertCmd.Parameters.AddWithValue("@ExamBoard", rvSyncItem.ExamBoard.ToString)
                         insertCmd.Parameters.AddWithValue("@VATCode", rvSyncItem.VATCode.ToString)
                         insertCmd.Parameters.AddWithValue("@AdditionalInformationForm", ProxyHelper.SetSQLiteNullable(rvSyncItem.AdditionalInformationForm, "Guid"))
-                        insertCmd.Parameters.AddWithValue("@OpenDate", String.Format("{0:yyyy-MM-dd HH:MM}", rvSyncItem.OpenDate))
-                        insertCmd.Parameters.AddWithValue("@CloseDate", String.Format("{0:yyyy-MM-dd HH:MM}", rvSyncItem.CloseDate))
+                        insertCmd.Parameters.AddWithValue("@OpenDate", String.Format("{0:yyyy-MM-dd HH:mm}", rvSyncItem.OpenDate))
+                        insertCmd.Parameters.AddWithValue("@CloseDate", String.Format("{0:yyyy-MM-dd HH:mm}", rvSyncItem.CloseDate))
                         insertCmd.Parameters.AddWithValue("@RequestSubject", rvSyncItem.RequestSubject)
                         insertCmd.Parameters.AddWithValue("@RequestGrade", rvSyncItem.RequestGrade)
                         insertCmd.Parameters.AddWithValue("@RequestTimeSlot", rvSyncItem.RequestTimeSlot)
@@ -167,10 +167,10 @@ Partial Public Class ExamSessionProxy
                         ' The same in-sync rule as the update branch, applied to new rows.
                         If RecordInSync Then
                             insertCmd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+                            insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                         Else
-                            insertCmd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
-                            insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", rvSyncItem.LastSyncDateTime))
+                            insertCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
+                            insertCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", rvSyncItem.LastSyncDateTime))
                         End If
 
                         Await insertCmd.ExecuteNonQueryAsync
