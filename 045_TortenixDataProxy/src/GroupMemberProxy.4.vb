@@ -94,7 +94,7 @@ Partial Public Class GroupMemberProxy
                         UpdateMemberNocmnd.Parameters.AddWithValue("@Notes", MemberModel.Notes)
                         UpdateMemberNocmnd.Parameters.AddWithValue("@Booker", SetSQLiteNullable(MemberModel.Booker, "Guid"))
                         UpdateMemberNocmnd.Parameters.AddWithValue("@LeaveReason", SetSQLiteNullable(MemberModel.LeaveReason, "Guid"))
-                        UpdateMemberNocmnd.Parameters.AddWithValue("@ApplicationDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", MemberModel.ApplicationDateTime))
+                        UpdateMemberNocmnd.Parameters.AddWithValue("@ApplicationDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", MemberModel.ApplicationDateTime))
                         UpdateMemberNocmnd.Parameters.AddWithValue("@ApplicationRef", MemberModel.ApplicationRef)
                         UpdateMemberNocmnd.Parameters.AddWithValue("@AdditionalInformationXML", MemberModel.AdditionalInformationXML)
                         UpdateMemberNocmnd.Parameters.AddWithValue("@AdditionalInformationForm", SetSQLiteNullable(MemberModel.AdditionalInformationForm, "Guid"))
@@ -109,11 +109,11 @@ Partial Public Class GroupMemberProxy
                         ' stamped with now and the model's LastSyncDateTime is kept.
                         If RecordInSync Then
                             UpdateMemberNocmnd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            UpdateMemberNocmnd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+                            UpdateMemberNocmnd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
 
                         Else
-                            UpdateMemberNocmnd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
-                            UpdateMemberNocmnd.Parameters.AddWithValue("@LastSyncDateTime", MemberModel.LastSyncDateTime)
+                            UpdateMemberNocmnd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
+                            UpdateMemberNocmnd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", MemberModel.LastSyncDateTime))
 
                         End If
 
@@ -144,7 +144,7 @@ Partial Public Class GroupMemberProxy
                         insertMemberNocmnd.Parameters.AddWithValue("@Notes", MemberModel.Notes)
                         insertMemberNocmnd.Parameters.AddWithValue("@Booker", SetSQLiteNullable(MemberModel.Booker, "Guid"))
                         insertMemberNocmnd.Parameters.AddWithValue("@LeaveReason", SetSQLiteNullable(MemberModel.LeaveReason, "Guid"))
-                        insertMemberNocmnd.Parameters.AddWithValue("@ApplicationDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", MemberModel.ApplicationDateTime))
+                        insertMemberNocmnd.Parameters.AddWithValue("@ApplicationDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", MemberModel.ApplicationDateTime))
                         insertMemberNocmnd.Parameters.AddWithValue("@ApplicationRef", MemberModel.ApplicationRef)
                         insertMemberNocmnd.Parameters.AddWithValue("@AdditionalInformationXML", MemberModel.AdditionalInformationXML)
                         insertMemberNocmnd.Parameters.AddWithValue("@AdditionalInformationForm", SetSQLiteNullable(MemberModel.AdditionalInformationForm, "Guid"))
@@ -156,11 +156,11 @@ Partial Public Class GroupMemberProxy
                         ' update branch.
                         If RecordInSync Then
                             insertMemberNocmnd.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            insertMemberNocmnd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Date.Now))
+                            insertMemberNocmnd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
 
                         Else
-                            insertMemberNocmnd.Parameters.AddWithValue("@ModifiedDateTime", Date.Now)
-                            insertMemberNocmnd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", MemberModel.LastSyncDateTime))
+                            insertMemberNocmnd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
+                            insertMemberNocmnd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", MemberModel.LastSyncDateTime))
 
                         End If
                         Await insertMemberNocmnd.ExecuteNonQueryAsync()
