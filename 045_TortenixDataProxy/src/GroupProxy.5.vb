@@ -173,10 +173,10 @@ PerformInsert:
                             ' instead stamps ModifiedDateTime so the row is picked up by a
                             ' later sync, and keeps the model's LastSyncDateTime.
                             UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
+                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
-                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", Group.LastSyncDateTime)
+                            UpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
+                            UpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Group.LastSyncDateTime))
                         End If
 
                         ' The affected row count is discarded, so an update that matches no
@@ -230,10 +230,10 @@ PerformInsert:
                             ' The same in-sync and dirty rule applies to new rows as to
                             ' updates.
                             InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
-                            InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", DateTime.Now))
+                            InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DateTime.Now)
-                            InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:MM}", Group.LastSyncDateTime))
+                            InsertCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
+                            InsertCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Group.LastSyncDateTime))
                         End If
 
                         Await InsertCommand.ExecuteNonQueryAsync()
