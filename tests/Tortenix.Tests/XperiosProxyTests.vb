@@ -83,4 +83,25 @@ Public Class XperiosProxyTests
         Await LocalDatabase.CloseConnections()
     End Function
 
+    <Fact>
+    Public Async Function ABatchWhoseSecondInsertFailsKeepsNoneOfItsRows() As Task
+        Await OpenCacheAsync(200103)
+        Using Proxy As New ActivityCategoryProxy(False)
+            Assert.True(Proxy.ValidateLocalTable().Success)
+            Dim Kept As New ActivityCategoryModel With {.ActivityCategory = Guid.NewGuid, .ActivityCategoryDsc = "Strings"}
+            ' A row sent without its description: the insert refuses it.
+            Dim Refused As New ActivityCategoryModel With {.ActivityCategoryDsc = Nothing}
+            Dim Stored = Await Proxy.UpdateActivityCategoryListToSyncAsync(True, New List(Of ActivityCategoryModel) From {Kept, Refused})
+            Assert.False(Stored.Success)
+
+            ' The failed batch is rolled back whole, so the caller can send it again.
+            Using Db As New DatabaseConnection
+                Using Cmd As New Microsoft.Data.Sqlite.SqliteCommand("Select count(*) from tblActivityCategory", Db.Connection)
+                    Assert.Equal(0L, CLng(Cmd.ExecuteScalar()))
+                End Using
+            End Using
+        End Using
+        Await LocalDatabase.CloseConnections()
+    End Function
+
 End Class
