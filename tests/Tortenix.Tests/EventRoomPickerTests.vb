@@ -6,6 +6,7 @@ Imports Xunit
 
 ' An event's room picker (EventViewModel.17 GetAvailableLK, its room branch) offers the unarchived
 ' rooms of the event's own venue only.
+<Collection("LocalDatabase")>
 Public Class EventRoomPickerTests
 
     <Fact>
