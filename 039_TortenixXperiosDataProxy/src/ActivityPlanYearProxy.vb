@@ -549,9 +549,6 @@ Inherits TortenixBaseProxy
                                     vInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                                     vInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                 Else
-                                    ' Unlike the update branch, this passes ModifiedDateTime as a
-                                    ' DateTime rather than the formatted string. How it is stored
-                                    ' is then left to the SQLite provider.
                                     vInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{DateTime.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     vInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{vModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                 End If

@@ -31,8 +31,8 @@ Partial Public Class AuditionTimeSlotProxy
     End Sub
 
     ''' <summary>
-    ''' Makes sure the local slot table exists and matches the model version. A failed lookup or a
-    ''' failed drop returns that error.
+    ''' Makes sure the local slot table exists and matches the model version. A failed lookup, a
+    ''' failed drop or a failed create statement returns that error.
     ''' </summary>
     Public Function ValidateLocalTable() As ServerObjectReplyContext(Of Boolean)
 

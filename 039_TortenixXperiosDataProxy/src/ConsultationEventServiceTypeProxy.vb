@@ -36,7 +36,8 @@ Partial Public Class ConsultationEventServiceTypeProxy
 #Region "Local database methods"
   ''' <summary>
   ''' Returns True when the table already matched CurrentVersionNo, and False when it was rebuilt
-  ''' during this call. Success is False if the version read, the existence check or the drop fails.
+  ''' during this call. Success is False if the version read, the existence check, the drop or a create
+  ''' statement fails.
   ''' </summary>
   Public Function ValidateLocalTable() As ServerObjectReplyContext(Of Boolean)
     Dim rVal As New ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
