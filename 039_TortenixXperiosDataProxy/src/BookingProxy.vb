@@ -52,7 +52,7 @@ Public Class BookingProxy
                                        PupilLastName As String,
                                        ServiceCategory As Integer) As Task(Of ServerModelListReplyContext(Of Booking_CheckForDuplicateApplicationModel))
 
-        Dim Args As String = $"ContactID={ContactID}&PupilID={PupilID}&ActivityID={ActivityID}&PupilFirstName={System.Net.WebUtility.UrlEncode(PupilFirstName)}&PupilLastName={System.Net.WebUtility.UrlEncode(PupilLastName)}&ServiceCategory={ServiceCategory}"
+        Dim Args As String = $"ContactID={ContactID}&PupilID={PupilID}&ActivityID={ActivityID}&PupilFirstName={Uri.EscapeDataString(If(PupilFirstName, ""))}&PupilLastName={Uri.EscapeDataString(If(PupilLastName, ""))}&ServiceCategory={ServiceCategory}"
         Return Await GetModelListAsync(Of Booking_CheckForDuplicateApplicationModel)("Booking/CheckForDuplicateApplication", Args).ConfigureAwait(False)
 
     End Function
