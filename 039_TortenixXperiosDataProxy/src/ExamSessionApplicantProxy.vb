@@ -76,8 +76,8 @@ Partial Public Class ExamSessionApplicantProxy
 						_rp.Success = False
 						_rp.ErrorContext = srtable.ErrorContext
 
-						' If the drop fails, that reply goes back unchanged and no create
-						' statements run.
+						' If the drop fails, the prepared reply goes back with the drop's error and
+						' no create statements run.
 						Return _rp
 					End If
 
