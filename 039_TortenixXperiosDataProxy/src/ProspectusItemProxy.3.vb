@@ -43,7 +43,7 @@ Partial Public Class ProspectusItemProxy
                                                           ProspectusSchoolPurchase As Guid,
                                                           LanguageCode As String
                                                           ) As Task(Of ServerModelListReplyContext(Of ProspectusItem_SelectBySchoolProspectusModel))
-        ' LanguageCode is inserted as given, with no escaping.
+        ' LanguageCode is URL-encoded; Nothing is sent as an empty value.
         Dim PostContent As String = $"ProspectusSchoolPurchase={ProspectusSchoolPurchase}&LanguageCode={Uri.EscapeDataString(If(LanguageCode, ""))}"
         Return Await Me.GetModelListAsync(Of ProspectusItem_SelectBySchoolProspectusModel)(
                                     "ProspectusItem/SelectBySchoolProspectus",

@@ -9,7 +9,7 @@ Partial Public Class ProspectusItemProxy
     Public Async Function SelectByServiceTypeVenueAsync(VenueID As Guid, ServiceType As Guid, LanguageCode As String) As _
                 Task(Of ServerModelListReplyContext(Of ProspectusItem_SelectByServiceTypeVenueModel))
 
-        ' Guids interpolate as hyphenated "D" strings; LanguageCode is inserted exactly as passed.
+        ' Guids interpolate as hyphenated "D" strings; LanguageCode is URL-encoded.
         Dim ParamString = $"VenueID={VenueID}&ServiceType={ServiceType}&LanguageCode={Uri.EscapeDataString(If(LanguageCode, ""))}"
 
         Return Await GetModelListAsync(Of ProspectusItem_SelectByServiceTypeVenueModel)("ProspectusItem/SelectByServiceTypeVenue", ParamString).ConfigureAwait(False)

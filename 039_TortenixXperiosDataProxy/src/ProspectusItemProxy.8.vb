@@ -37,8 +37,8 @@ Partial Public Class ProspectusItemProxy
     End Function
 
     Public Async Function SelectByVenueAndServiceTypeAsync(VenueID As Guid, ServiceType As Guid, LanguageCode As String) As Task(Of ServerModelListReplyContext(Of ProspectusItem_SelectByVenueAndServiceTypeModel))
-        ' The Guids take their default hyphenated form, and LanguageCode goes into the query
-        ' string exactly as given.
+        ' The Guids take their default hyphenated form, and LanguageCode is URL-encoded into the
+        ' query string.
         Dim qs = $"VenueID={VenueID}&ServiceType={ServiceType}&LanguageCode={Uri.EscapeDataString(If(LanguageCode, ""))}"
         ' ConfigureAwait(False) lets the rest of this method run off the caller's
         ' synchronization context, unlike the lookups in this class.
