@@ -360,8 +360,6 @@ Public Class ActivityPlanYearProxy
                         updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
                     Else
                         updateCommand.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
-                        ' The Date is passed unformatted here. The insert branch below formats the
-                        ' same value to minutes.
                         updateCommand.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", model.LastSyncDateTime))
                     End If
                     ' A failed update is recorded, but the loop moves on to the next model.
