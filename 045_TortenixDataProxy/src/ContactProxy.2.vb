@@ -5,7 +5,7 @@ Partial Public Class ContactProxy
     Inherits TortenixBaseProxy
 
     ''' <summary>
-    ''' Each argument goes into the query string as given, and a Nothing argument becomes an empty
+    ''' Each argument is escaped for the query string, and a Nothing argument becomes an empty
     ''' value, so a call without email or landline sends "Email=&amp;Landline1=".
     ''' </summary>
     Public Async Function SelectMatchingOrganisationAsync(ContactName As String, AddressLine1 As String, Email As String, Landline1 As String, PostCode As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of Contact_SelectMatchingOrganisationModel))

@@ -12,7 +12,7 @@ Partial Public Class ContactProxy
     ''' <param name="UseMaster">use false to last record to improve performance.</param>
     ''' <returns> Return list of ContactModel. and ReplyObject size will be 0 if not found.</returns>
     Public Async Function GetContactByTownAsync(ByVal Town As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ContactModel))
-        ' The value is placed after "Town=" as given, so "Canton" gives "Town=Canton".
+        ' The value is escaped and placed after "Town=", so "Canton" gives "Town=Canton".
         Dim cParameter As String = String.Format("Town={0}", Uri.EscapeDataString(If(Town, "")))
         Return Await Me.GetListAsync(Of ContactModel)("Contact/GetContactByTownAsync", cParameter, UseMaster).ConfigureAwait(False)
     End Function
@@ -24,7 +24,7 @@ Partial Public Class ContactProxy
     ''' <param name="UseMaster">use false to last record to improve performance.</param>
     ''' <returns> Return list of ContactModel. and ReplyObject size will be 0 if not found.</returns>
     Public Async Function GetContactByEmailAsync(ByVal Email As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ContactModel))
-        ' The value is placed after "Email=" as given, so "email.com" gives "Email=email.com".
+        ' The value is escaped and placed after "Email=", so "email.com" gives "Email=email.com".
         Dim cParameter As String = String.Format("Email={0}", Uri.EscapeDataString(If(Email, "")))
         Return Await Me.GetListAsync(Of ContactModel)("Contact/GetContactByEmailAsync", cParameter, UseMaster).ConfigureAwait(False)
     End Function
@@ -37,7 +37,7 @@ Partial Public Class ContactProxy
     ''' <param name="UseMaster">use false to last record to improve performance.</param>
     ''' <returns> Return list of ContactModel. and ReplyObject size will be 0 if not found.</returns>
     Public Async Function GetContactByWorkEmailAsync(ByVal WorkEmail As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ContactModel))
-        ' The value is placed after "WorkEmail=" as given.
+        ' The value is escaped and placed after "WorkEmail=".
         Dim cParameter As String = String.Format("WorkEmail={0}", Uri.EscapeDataString(If(WorkEmail, "")))
         Return Await Me.GetListAsync(Of ContactModel)("Contact/GetContactByWorkEmailAsync", cParameter, UseMaster).ConfigureAwait(False)
     End Function

@@ -247,8 +247,8 @@ Partial Public Class ContactProxy
     ''' </summary>
     Public Async Function FindOrganisationsAsync(ByVal ContactName As String, ByVal BusinessType As Guid, ByVal Longitude As Single, ByVal Latitude As Single, ByVal RadiusInKm As Single, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of Contact_FindOrganisationsModel))
         Dim respContext As ServerModelListReplyContext(Of Contact_FindOrganisationsModel)
-        ' Values are formatted with String.Format's default conversions and are put into the query
-        ' string as they come.
+        ' ContactName is escaped for the query string. The other values are formatted with
+        ' String.Format's default conversions.
         Dim fullURL As String = String.Format("ContactName={0}&BusinessType={1}&Longitude={2}&Latitude={3}&RadiusInKm={4}", Uri.EscapeDataString(If(ContactName, "")), BusinessType, Longitude, Latitude, RadiusInKm)
         respContext = Await Me.GetListAsync(Of Contact_FindOrganisationsModel)("Contact/FindOrganisationsAsync", fullURL, UseMaster).ConfigureAwait(False)
         Return respContext

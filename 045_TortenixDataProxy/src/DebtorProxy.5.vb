@@ -40,7 +40,7 @@ Partial Public Class DebtorProxy
         Dim strQueryparameters As String
         Dim oServerReplyResult As ServerModelListReplyContext(Of DebtorModel)
 
-        ' Town is placed into the query string exactly as passed, so a Nothing value yields
+        ' Town is escaped for the query string, and a Nothing value yields
         ' "Town=".
         strQueryparameters = String.Format("Town={0}", Uri.EscapeDataString(If(Town, "")))
         oServerReplyResult = Await GetListAsync(Of DebtorModel)("Debtor/GetDebtorByTownAsync", strQueryparameters, UseMaster).ConfigureAwait(False)
