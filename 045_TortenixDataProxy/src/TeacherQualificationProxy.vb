@@ -41,13 +41,33 @@ Public Class TeacherQualificationProxy
                 sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
                 Dim createReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString())
+                If Not createReply.Success Then
+                    retVal.Success = False
+                    retVal.ErrorContext = createReply.ErrorContext
+                    Return retVal
+                End If
                 sb = New System.Text.StringBuilder
                 sb.AppendLine("CREATE INDEX " & LocalTableName & "_TeacherID On " & LocalTableName & " (TeacherID)")
                 Dim IndexReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL(sb.ToString())
+                If Not IndexReply.Success Then
+                    retVal.Success = False
+                    retVal.ErrorContext = IndexReply.ErrorContext
+                    Return retVal
+                End If
                 If TableVerionReply.ReplyObject = -1 Then
                     Dim insertReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "',1)")
+                    If Not insertReply.Success Then
+                        retVal.Success = False
+                        retVal.ErrorContext = insertReply.ErrorContext
+                        Return retVal
+                    End If
                 Else
                     Dim UpdateReply As ServerReplyContext = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=1 where TableName = '" & LocalTableName & "'")
+                    If Not UpdateReply.Success Then
+                        retVal.Success = False
+                        retVal.ErrorContext = UpdateReply.ErrorContext
+                        Return retVal
+                    End If
                 End If
                 retVal.ReplyObject = False
             End If
