@@ -213,7 +213,7 @@ Public Class IssueTeamProxy
 						dbUpdCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
 					Else
 						dbUpdCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-						dbUpdCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{IssueTeamModel.LastSyncDateTime}")
+						dbUpdCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{IssueTeamModel.LastSyncDateTime:yyyy-MM-dd HH:mm}")
 					End If
 					Try
 						Await dbUpdCmd.ExecuteNonQueryAsync.ConfigureAwait(False)
