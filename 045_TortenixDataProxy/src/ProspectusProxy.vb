@@ -137,8 +137,8 @@ Public Class ProspectusProxy
 
     Public Async Function SelectItemsByCentreAsync(CentreID As Guid, LanguageCode As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of Prospectus_SelectItemsByCentreModel))
 
-        ' Guid interpolation uses the default hyphenated form. LanguageCode goes into the query
-        ' string exactly as passed.
+        ' Guid interpolation uses the default hyphenated form. LanguageCode is URL-escaped, and
+        ' Nothing is sent as an empty value.
         Dim cmd As String = $"CentreID={CentreID}&LanguageCode={Uri.EscapeDataString(If(LanguageCode, ""))}"
         Return Await MyBase.GetListAsync(Of Prospectus_SelectItemsByCentreModel)("Prospectus/SelectItemsByCentreAsync", cmd, UseMaster).ConfigureAwait(False)
 

@@ -13,8 +13,8 @@ Partial Public Class PupilProxy
     ''' <param name="Email"></param>
     ''' <returns></returns>
     Public Async Function GetPupilByEmailAsync(ByVal Email As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of PupilModel))
-        ' The criteria is a single "Name=value" string, and the email is inserted exactly as
-        ' given. An empty email still sends "Email=".
+        ' The criteria is a single "Name=value" string, and the email is URL-escaped. An empty
+        ' or Nothing email still sends "Email=".
         Dim objCriteria As String = String.Format("Email={0}", Uri.EscapeDataString(If(Email, "")))
         ' The reply is a list, so a lookup can return no pupils or several, and callers must
         ' handle both.

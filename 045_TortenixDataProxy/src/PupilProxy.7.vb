@@ -197,8 +197,6 @@ Partial Public Class PupilProxy
                             InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
                             InsertCMD.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
-                            ' LastSyncDateTime from the model is formatted to minute text here,
-                            ' while the update path binds it unformatted.
                             InsertCMD.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", Pupil.LastSyncDateTime))
                         End If
 

@@ -79,7 +79,7 @@ Partial Public Class SchoolProxy
                                                     SchoolDependantsMask As Integer,
                                                     Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of SchoolModel))
 
-        ' DFENumber is a String inserted as given; Nothing formats as an empty value, giving
+        ' DFENumber is a String, URL-escaped; Nothing becomes an empty value, giving
         ' "DFENumber=&SchoolDependantsMask=...".
         Dim Parameters As String = String.Format("DFENumber={0}&SchoolDependantsMask={1}", Uri.EscapeDataString(If(DFENumber, "")), SchoolDependantsMask)
 

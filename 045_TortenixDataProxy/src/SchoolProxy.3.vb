@@ -31,8 +31,8 @@ Partial Public Class SchoolProxy
         ' Get the school list
         Dim Results = Await GetListAsync(Of SchoolModel)("School/GetSchoolByPostCodeAsync", RequestString, UseMaster).ConfigureAwait(False)
 
-        ' The postcode is inserted exactly as given, so the request reads like "PostCode="
-        ' followed by that text, then "&SchoolDependantsMask=3" for a mask of 3.
+        ' The postcode is URL-escaped, so the request reads like "PostCode="
+        ' followed by that escaped text, then "&SchoolDependantsMask=3" for a mask of 3.
         Return Results
     End Function
 

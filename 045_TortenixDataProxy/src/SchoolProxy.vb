@@ -268,7 +268,7 @@ Partial Public Class SchoolProxy
   ''' <param name="LikeName">Like Name: eg: Brigg</param>
   ''' <param name="UseMaster">True = From The Master Database, False=From the 'DeviceID' down-sampled database, Default=False</param>
   Public Async Function FindSchoolsAsync(LikeTown As String, LikeName As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of Models.School_FindSchoolsModel))
-    ' Town and name are placed into the query string as given, e.g. LikeTown=Brigg and
+    ' Town and name are URL-escaped into the query string, e.g. LikeTown=Brigg and
     ' LikeName=Brigg give "LikeTown=Brigg&LikeName=Brigg".
     Dim QueryString As String = $"LikeTown={Uri.EscapeDataString(If(LikeTown, ""))}&LikeName={Uri.EscapeDataString(If(LikeName, ""))}"
     ' ConfigureAwait(False) resumes off the caller's synchronization context, so a caller that

@@ -343,8 +343,6 @@ Public Class VisionAssignmentItemProxy
                             sqlCommInsert.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                             sqlCommInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                         Else
-                            ' This branch binds the DateTime object itself rather than the
-                            ' minute-precision text used elsewhere.
                             sqlCommInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", DateTime.Now))
                             sqlCommInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", model.LastSyncDateTime))
                         End If
