@@ -30,8 +30,8 @@ Partial Public Class ContactActivityViewModel
         Get
             ' When ContactActivityType is Nothing or matches no enum entry, FirstOrDefault
             ' returns a default pair: its Key is the enum's zero value and its text is
-            ' Nothing. A lifted comparison against a null Integer? yields Nothing, which Where
-            ' treats as no match.
+            ' Nothing. The HasValue test keeps a null Integer? out of the comparison, so it
+            ' matches no entry.
             Return ContactActivityTypeEnums.Where(Function(x) ContactActivityType.HasValue AndAlso x.Key = ContactActivityType.Value).FirstOrDefault
         End Get
         Set(value As KeyValuePair(Of ContactActivityModel.ContactActivityTypeEnum, String))

@@ -17,7 +17,7 @@ Partial Public Class DLInvoiceViewModel
 
     Public ReadOnly Property SelectedInvoiceType As KeyValuePair(Of DLInvoiceModel.InvoiceTypeEnum, String)
         Get
-            ' When InvoiceType is Nothing, the lifted comparison is never True. When no enum
+            ' When InvoiceType is Nothing, the HasValue test matches nothing. When no enum
             ' member matches, FirstOrDefault also finds nothing. In both cases the result is a
             ' default pair whose Value is Nothing.
             Return InvoiceTypeEnums.Where(Function(x) InvoiceType.HasValue AndAlso x.Key = InvoiceType.Value).FirstOrDefault

@@ -16,7 +16,7 @@ Public Class DefaultImageViewModel
     Public Property SelectedDefaultImageType As KeyValuePair(Of DefaultImageModel.DefaultImageTypeEnum, String)
         Get
             ' If no entry matches, FirstOrDefault returns a default pair with a Nothing text. A
-            ' Nothing type never matches because the lifted comparison is not True.
+            ' Nothing type never matches because of the HasValue test.
             Return DefaultImageTypeEnums.Where(Function(x) DefaultImageType.HasValue AndAlso x.Key = DefaultImageType.Value).FirstOrDefault
         End Get
         Set

@@ -185,8 +185,8 @@ Partial Public Class EventViewModel
         ElseIf Me.ItemModel.WasDeleted Then
             Dim LKEventViewModel As LKEventViewModel = Nothing
             If LKEventViewModelCollection IsNot Nothing Then
-                ' This branch expects VMLK to be set and to hold an entry for this EventID, as its
-                ' model is read straight after.
+                ' This branch expects VMLK to be set. With no entry for this EventID, the model
+                ' read straight after is Nothing.
                 LKEventViewModel = LKEventViewModelCollection.VMLK.Where(Function(m) m.ID = Me.EventID).FirstOrDefault
                 Dim LKEventModel As LKEventModel = If(LKEventViewModel Is Nothing, Nothing, LKEventViewModel.LKEventModel)
 
