@@ -386,6 +386,7 @@ Public Class LocalDatabase
                         Loop
                     End Using
                 Catch ex As Exception
+                    reply.Success = False
                     reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmd)
                     reply.ErrorContext.IsFatal = True
@@ -429,8 +430,11 @@ Public Class LocalDatabase
                         LocalSyncFInfo.Delete()
                         Exit For
                     Catch ex As Exception
-                        reply.SetFatalError("Delete Local Database", ex, "OpenLocalDatabase", "")
-                        Return reply
+                        If i = 4 Then
+                            reply.SetFatalError("Delete Local Database", ex, "OpenLocalDatabase", "")
+                            Return reply
+                        End If
+                        Threading.Thread.Sleep(500)
                     End Try
                 Next
             End If
@@ -526,7 +530,7 @@ Public Class LocalDatabase
 
     End Function
     ''' <summary>
-    ''' The backup is always read from the TortenixLocal file name, whatever IsMobile is set to.
+    ''' The backup is read from the TortenixMobile file name on mobile and the TortenixLocal file name otherwise.
     ''' </summary>
     Public Shared Async Function UploadSyncDatabaseAsync(CustomerNo As Integer, ZendevioID As Guid, UploadProgress As Action(Of Integer)) As Task(Of ServerReplyContext)
         Dim Reply As New ServerReplyContext
@@ -541,7 +545,7 @@ Public Class LocalDatabase
         ' hour that is not yet completed, which is treated as still running.
         If (SyncUploadModel.DateUploadCompleted <> Date.MinValue AndAlso SyncUploadModel.DateUploadCompleted > DateAdd(DateInterval.Day, -7, Date.Now)) OrElse (SyncUploadModel.DateUploadStarted <> Date.MinValue AndAlso SyncUploadModel.ZendevioID <> ZendevioID AndAlso SyncUploadModel.DateUploadStarted > DateAdd(DateInterval.Hour, -1, Date.Now)) Then Return Reply
         'Create Backup of Database
-        Dim SyncDBPath As String = LocalDatabasePath & "/TortenixLocal_" & CustomerNo & ".sync"
+        Dim SyncDBPath As String = If(IsMobile, LocalDatabasePath & "/TortenixMobile_" & CustomerNo & ".sync", LocalDatabasePath & "/TortenixLocal_" & CustomerNo & ".sync")
         Dim BlobDBPath As String = LocalDatabasePath & "/TortenixLocal_" & CustomerNo & ".upload"
 
         Try
@@ -661,7 +665,11 @@ Public Class LocalDatabase
             Using zip As ZipArchive = ZipFile.Open(ZipDBName, ZipArchiveMode.Read)
                 ' With overwrite set to True, an existing local .sync file of the same name is
                 ' replaced. OpenLocalDatabase closes all connections before reaching this step.
-                zip.ExtractToDirectory(LocalDatabasePath, True)
+                If IsMobile Then
+                    zip.GetEntry("TortenixLocal_" & CustomerNo & ".sync").ExtractToFile(LocalDatabasePath & "/TortenixMobile_" & CustomerNo & ".sync", True)
+                Else
+                    zip.ExtractToDirectory(LocalDatabasePath, True)
+                End If
             End Using
             ' The zip is removed only after a successful extraction. If extraction fails, it stays
             ' on disk.
