@@ -72,6 +72,7 @@ Partial Public Class Schedule
       End If
     End Using
 
+    If _activityPlanModel.VenueID.HasValue Then
     Using ContactProxy As New ContactProxy(Me.APIKey, False, Me.UseUnauthorisedAPIService)
       Dim VenueContactReply As ServerModelReplyContext(Of Models.ContactModel) = Await ContactProxy.GetContactModelAsync(_activityPlanModel.VenueID)
       If VenueContactReply.Success Then
@@ -81,6 +82,7 @@ Partial Public Class Schedule
         Return ReturnServerReply.ToServerReplyContext
       End If
     End Using
+    End If
 
     Using ConfigurationProxy As New ConfigurationProxy(Me.APIKey, False, Me.UseUnauthorisedAPIService)
       Dim ConfigurationReply As ServerModelReplyContext(Of Models.ConfigurationModel) = Await ConfigurationProxy.GetConfigurationModelAsync
@@ -195,9 +197,11 @@ Partial Public Class Schedule
     _singleDiariseInfo.VenueRoom = MasterDiaryRecord.VenueRoom
     ' Only the bits in &H18 are kept and every other category bit is cleared, so &H1F becomes
     ' &H18 and &H07 becomes 0.
-    _singleDiariseInfo.VenueContactCategory = VenueContactModel.ContactCategory And &H18
-    _singleDiariseInfo.VenueID = VenueContactModel.ContactID
-    _singleDiariseInfo.VenueName = VenueContactModel.ContactName
+    If VenueContactModel IsNot Nothing Then
+      _singleDiariseInfo.VenueContactCategory = VenueContactModel.ContactCategory And &H18
+      _singleDiariseInfo.VenueID = VenueContactModel.ContactID
+      _singleDiariseInfo.VenueName = VenueContactModel.ContactName
+    End If
     _singleDiariseInfo.ActivityPlanDsc = _activityPlanModel.ActivityPlanDsc
     _singleDiariseInfo.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategory
     _singleDiariseInfo.ActivityPlanYear = _activityPlanYearModel.ActivityPlanYear
