@@ -124,8 +124,9 @@ Partial Public Class Schedule
             End If
         End Using
 
+        If apm.VenueID.HasValue Then
         Using oTeacherXpvhProxy As New ContactProxy(APIKey,, True)
-            ' The plan must have a VenueID here, because .Value throws when it is empty.
+            ' The venue contact is only read when the plan has a VenueID.
             Dim oTeacherXpvhModelReplyContext As ServerModelReplyContext(Of ContactModel) = Await oTeacherXpvhProxy.GetContactModelAsync(apm.VenueID.Value)
 
             If oTeacherXpvhModelReplyContext.Success Then
@@ -135,6 +136,7 @@ Partial Public Class Schedule
                 Return scrc.ToServerReplyContext
             End If
         End Using
+        End If
 
         'get first session date
         dtFirstSessionDate = New DateTime(masterAcademicYearModel.AcademicYearNo, cm.StartAcademicYearMonth, 1)
@@ -221,7 +223,7 @@ Partial Public Class Schedule
         ' The stored start is treated as UTC and shifted to the server's local zone. For
         ' example, 09:00 UTC on a server at UTC+1 becomes 10:00. The kind is then set to
         ' Unspecified so the value carries wall-clock time only.
-        Dim convertedTime As DateTime = DateTime.SpecifyKind(DateTime.SpecifyKind(masterDiaryRecord.StartDateTime.Value, DateTimeKind.Utc).ToLocalTime(), DateTimeKind.Unspecified)
+        Dim convertedTime As DateTime = If(masterDiaryRecord.StartDateTime.HasValue, DateTime.SpecifyKind(DateTime.SpecifyKind(masterDiaryRecord.StartDateTime.Value, DateTimeKind.Utc).ToLocalTime(), DateTimeKind.Unspecified), Nothing)
 
         Dim r As New DiariseInfo With {
         .DiaryModels = ExistingDiaryEntries,
@@ -232,9 +234,11 @@ Partial Public Class Schedule
         r.DayNo = If(masterDiaryRecord.StartDateTime.HasValue, convertedTime.DayOfWeek, -1)
         r.Duration = masterDiaryRecord.Duration
         r.VenueRoom = masterDiaryRecord.VenueRoom
-        r.VenueContactCategory = tXpvh.ContactCategory
-        r.VenueID = tXpvh.ContactID
-        r.VenueName = tXpvh.ContactName
+        If tXpvh IsNot Nothing Then
+            r.VenueContactCategory = tXpvh.ContactCategory
+            r.VenueID = tXpvh.ContactID
+            r.VenueName = tXpvh.ContactName
+        End If
         r.ActivityPlanDsc = apm.ActivityPlanDsc
         r.ServiceTypeCategory = CType(stm.ServiceTypeCategory, ServiceTypeModel.ServiceTypeCategoryEnum)
         r.LinkedToTerms = apm.LinkedToTerms
@@ -293,6 +297,7 @@ Partial Public Class Schedule
 
         'for each teacher find the rules
         For Each oDiary As DiaryModel In ExistingDiaryEntries.Where(Function(x) x.DiaryType = DiaryModel.DiaryTypeEnum.Paid_Teacher)
+            If r.TeacherList.ContainsKey(oDiary.Owner) Then Continue For
 
             ' Reset on every pass so a teacher never inherits the previous teacher's contact.
             teacherXpvhModel = Nothing
@@ -332,8 +337,8 @@ Partial Public Class Schedule
             .TravelAllowance = oDiary.TravelAllowance,
             .TravelDistance = oDiary.TravelDistance
         }
-            ' Dictionary.Add throws if the same Owner has more than one Paid_Teacher entry, so
-            ' each teacher may be paid on only one entry.
+            ' A teacher with Paid_Teacher entries for several sessions is added once, from the
+            ' first of them.
             r.TeacherList.Add(oDiary.Owner, oTeacher)
         Next
 
