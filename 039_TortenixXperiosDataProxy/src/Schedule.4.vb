@@ -79,6 +79,7 @@ Partial Public Class Schedule : Implements IDisposable
             End If
         End Using
 
+        If ActivityPlan_Model.VenueID IsNot Nothing Then
         Using ContactProxy = New ContactProxy(Me.APIKey, False, True)
             Dim ContactServerReply = Await ContactProxy.GetContactModelAsync(ActivityPlan_Model.VenueID)
             If ContactServerReply.Success Then
@@ -88,6 +89,7 @@ Partial Public Class Schedule : Implements IDisposable
                 Return ServerReply.ToServerReplyContext
             End If
         End Using
+        End If
 
         ' This date is the lower bound for all the non-working time lookups. For example,
         ' AcademicYearNo 2024 with StartAcademicYearMonth 9 gives 1 Sep 2024. The Date constructor
@@ -174,13 +176,13 @@ Partial Public Class Schedule : Implements IDisposable
         ' cleared so later date arithmetic treats it as a plain wall-clock time. For example,
         ' 2024-10-07 08:30 UTC on a UK server becomes 09:30 with no kind attached.
         Dim DiariseInfo = New DiariseInfo With {.DiaryModels = Diaries,
-                                                .ScheduledLocalTime = DateTime.SpecifyKind(DateTime.SpecifyKind(FirstSession.StartDateTime, DateTimeKind.Utc).ToLocalTime, DateTimeKind.Unspecified),
+                                                .ScheduledLocalTime = If(FirstSession.StartDateTime Is Nothing, Nothing, DateTime.SpecifyKind(DateTime.SpecifyKind(FirstSession.StartDateTime.Value, DateTimeKind.Utc).ToLocalTime, DateTimeKind.Unspecified)),
                                                 .DayNo = If(FirstSession.StartDateTime Is Nothing, -1, CInt(FirstSession.StartDateTime.Value.DayOfWeek)),
                                                 .Duration = FirstSession.Duration,
                                                 .VenueRoom = FirstSession.VenueRoom,
-                                                .VenueContactCategory = VenueContact_Model.ContactCategory,
-                                                .VenueID = VenueContact_Model.ContactID,
-                                                .VenueName = VenueContact_Model.ContactName,
+                                                .VenueContactCategory = If(VenueContact_Model Is Nothing, 0, VenueContact_Model.ContactCategory),
+                                                .VenueID = VenueContact_Model?.ContactID,
+                                                .VenueName = VenueContact_Model?.ContactName,
                                                 .ActivityPlanDsc = ActivityPlan_Model.ActivityPlanDsc,
                                                 .ServiceTypeCategory = ServiceType_Model.ServiceTypeCategory,
                                                 .LinkedToTerms = ActivityPlan_Model.LinkedToTerms,
@@ -221,6 +223,7 @@ Partial Public Class Schedule : Implements IDisposable
         ' Every person-category diary entry is treated as a teacher. Its pay and allowance fields
         ' are copied from that entry, not from the contact record.
         For Each Teacher In Diaries.Where(Function(x) x.ContactCategory = ContactModel.ContactCategoryEnum.Person)
+            If DiariseInfo.TeacherList.ContainsKey(Teacher.Owner) Then Continue For
 
             Dim Teacher_Model As ContactModel = Nothing
             Using ContactProxy = New ContactProxy(Me.APIKey, False, Me.UseUnauthorisedAPIService)
