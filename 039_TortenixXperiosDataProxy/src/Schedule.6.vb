@@ -201,14 +201,13 @@ Partial Public Class Schedule
             Dim TeacherNonWorkingTimes As New List(Of NonWorkingTimeModel)
 
             ' Teacher non-working time is fetched for all activity types from the academic year
-            ' start. On failure, the error is set on that reply itself and the reply is converted
-            ' and returned, not Context.
+            ' start. On failure, the error is set on Context, which is returned.
             Dim NonWorkingTimeModelReplyContext1 = Await GetNonWorkingTime(TuitionApplicantModel.TeacherID, Nothing, StartAcademicYearDate, True)
 
             If Not NonWorkingTimeModelReplyContext1.Success Then
-                NonWorkingTimeModelReplyContext1.SetError("CreatePending1to1ActivityPlan - Get Teacher", NonWorkingTimeModelReplyContext1, "")
+                Context.SetError("CreatePending1to1ActivityPlan - Get Teacher", NonWorkingTimeModelReplyContext1, "")
 
-                Return CType(NonWorkingTimeModelReplyContext1.ToServerReplyContext(), ServerModelReplyContext(Of ActivityPlanModel))
+                Return Context
             End If
 
             ' This replaces the empty list declared above with the fetched list.
@@ -230,7 +229,7 @@ Partial Public Class Schedule
                 Else
                     Context.SetError("CreatePending1to1ActivityPlan - Get Teacher", TeacherContractModelReplyContext, "")
 
-                    Return CType(TeacherContractModelReplyContext.ToServerReplyContext(), ServerModelReplyContext(Of ActivityPlanModel))
+                    Return Context
                 End If
             End Using
 
@@ -291,9 +290,10 @@ Partial Public Class Schedule
         Dim NonTeachingTimeModelReplyContext2 = Await GetNonWorkingTime(System.Guid.Parse("FFFFFFFF-FFFF-FFFF-FFFF-FFFFFFFFFFFF"), Nothing, StartAcademicYearDate, False)
 
         If Not NonTeachingTimeModelReplyContext2.Success Then
-            ' These three lookups return the reply's own error with no step label added to
-            ' Context.
-            Return CType(NonTeachingTimeModelReplyContext2.ToServerReplyContext(), ServerModelReplyContext(Of ActivityPlanModel))
+            ' These three lookups return the reply's own error on Context, with no step label
+            ' added.
+            Context.SetError(NonTeachingTimeModelReplyContext2.ErrorContext)
+            Return Context
         End If
 
         GlobalSchoolNonWorkingTimes = NonTeachingTimeModelReplyContext2.ObjectList
@@ -307,7 +307,8 @@ Partial Public Class Schedule
         Dim NonWorkingTimeModelReplyContext3 = Await GetNonWorkingTime(Nothing, TuitionApplicantModel.ServiceType, StartAcademicYearDate, False)
 
         If Not NonWorkingTimeModelReplyContext3.Success Then
-            Return CType(NonWorkingTimeModelReplyContext3.ToServerReplyContext(), ServerModelReplyContext(Of ActivityPlanModel))
+            Context.SetError(NonWorkingTimeModelReplyContext3.ErrorContext)
+            Return Context
         End If
 
         OtherNonWorkingTimes = NonWorkingTimeModelReplyContext3.ObjectList
@@ -321,7 +322,8 @@ Partial Public Class Schedule
         Dim NonWorkingTimeModelReplyContext4 = Await GetNonWorkingTime(TuitionApplicantModel.VenueID, Nothing, StartAcademicYearDate, False)
 
         If Not NonWorkingTimeModelReplyContext4.Success Then
-            Return CType(NonWorkingTimeModelReplyContext4.ToServerReplyContext(), ServerModelReplyContext(Of ActivityPlanModel))
+            Context.SetError(NonWorkingTimeModelReplyContext4.ErrorContext)
+            Return Context
         End If
         VenueNonWorkingTimes = NonWorkingTimeModelReplyContext4.ObjectList
 
