@@ -13,6 +13,10 @@ Public Class SchemaManager
     ''' </summary>
     Private LocalDatabase As LocalDatabase
     ''' <summary>
+    ''' Names of the tables already reached in the current walk. BuildSchema resets it.
+    ''' </summary>
+    Private VisitedTables As HashSet(Of String) = New HashSet(Of String)
+    ''' <summary>
     ''' The initializer gives each new instance an empty list. A table with no matching entries is
     ''' added with no relationships and no foreign-key flags.
     ''' </summary>
@@ -535,6 +539,7 @@ Public Class SchemaManager
         ' running at once on one SchemaManager would both read whichever instance was assigned
         ' last.
         LocalDatabase = New LocalDatabase
+        VisitedTables = New HashSet(Of String)
 
         'Build the schema...
         Dim Result As ServerReplyContext = Await GetTable(AnchorTable, Schema)
@@ -557,14 +562,15 @@ Public Class SchemaManager
     ''' <summary>
     ''' Reads one table's columns, follows each relationship that names this table as its parent,
     ''' then appends the table to Tables. The walk is depth-first and awaits one child at a time, so
-    ''' child tables are read in the order their entries appear in the relationship list. Nothing
-    ''' records which tables were already visited. A table reached through more than one entry is
-    ''' read and appended once for each path.
+    ''' child tables are read in the order their entries appear in the relationship list. Tables
+    ''' already reached in this walk are recorded, so a table reached through more than one entry
+    ''' is read and appended only once.
     ''' </summary>
     Private Async Function GetTable(ByVal TableName As String, ByVal Tables As List(Of SchemaTableModel)) As Task(Of ServerReplyContext)
 
         'Get the schema for the specified table
         Dim Schema As New SchemaTableModel
+        VisitedTables.Add(TableName)
         ' Both lists are created before the column lookup, so a table is never handed out with
         ' Nothing collections and the Add calls below need no checks.
         Schema.TableName = TableName
@@ -602,6 +608,7 @@ Public Class SchemaManager
                 ' an error reply. Several entries naming the same column just set the same flag
                 ' again.
                 Schema.SchemaColumns.Where(Function(x) x.ColumnName = R.ParentColumnName).FirstOrDefault.IsForeignKey = True
+                If VisitedTables.Contains(R.ChildTableName) Then Continue For
                 ' Recursion depth follows the length of the relationship chain from the anchor.
                 ' Each child is walked in full, including its own children, before the next
                 ' relationship of this table is considered.
