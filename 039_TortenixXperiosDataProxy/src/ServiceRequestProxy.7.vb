@@ -65,10 +65,12 @@ Partial Public Class ServiceRequestProxy
             End Using
 
         Catch ex As Exception
+            result.Success = False
+            result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
         End Try
 
         ' This is reached only when opening the connection or building the command throws. The
-        ' result then keeps its constructed defaults and has no error context.
+        ' result is then marked as failed and carries the error context.
         Return result
 
     End Function
