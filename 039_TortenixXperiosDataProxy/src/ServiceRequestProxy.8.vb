@@ -22,7 +22,8 @@ Partial Public Class ServiceRequestProxy
 
     Public Async Function GetServiceRequestModelAsync(ServiceRequest As Guid) As Task(Of ServerModelReplyContext(Of ServiceRequestModel))
         Dim pURL As String = $"ServiceRequest={ServiceRequest}"
-        ' Reads one request through the bare "ServiceRequest" route.
+        ' The bare "ServiceRequest" name is expanded by GetModelAsync to the
+        ' "ServiceRequest/GetServiceRequestModel" route.
         Return Await GetModelAsync(Of ServiceRequestModel)("ServiceRequest", pURL).ConfigureAwait(False)
     End Function
 
