@@ -54,6 +54,7 @@ Public Class SyncCacheManagerProxy
                 ' The shared changes are read from the master database, so the flag is set before
                 ' the call and cleared after it.
                 Me.UseMasterDatabase = True
+                Try
                 PostBody = String.Format(New CultureInfo("en-GB"), "&LastSyncDateTime={0:yyyy-MM-dd HH:mm:ss.fff}&SharedOnly={1}", LastSyncDateTime, True)
 
                 ' Call to the server
@@ -62,7 +63,9 @@ Public Class SyncCacheManagerProxy
                     Return lvReplyContext
                 End If
                 lvSecondReplyObject = lvReplyContext.ReplyObject
+                Finally
                 Me.UseMasterDatabase = False
+                End Try
 
             End If
 
