@@ -16,14 +16,14 @@ Partial Public Class TeacherProxy
     ''' </summary>
     ''' <param name="WorkEmail">Matching Teacher Email address.</param>
     Public Async Function TeacherLookupByWorkEmailAsync(WorkEmail As String) As Task(Of ServerLKModelListReplyContext(Of LKTeacherModel))
-        ' The filter names this same table, so it follows the master or non-master choice that
-        ' the lookup is given.
+        ' WorkEmail comes from the joined tblContact, which the teacher table does not share,
+        ' so it is left unqualified.
         Dim Table As String = If(Me.UseMasterDatabase, "tblTeacherMaster", "tblTeacher")
 
         ' Single quotes are doubled so the value stays inside its SQL string literal, for
         ' example O'Neil becomes O''Neil.
         Return Await Me.TeacherLookupAsync(String.Format(
-                                    "{0}.WorkEmail = '{1}'",
+                                    "WorkEmail = '{1}'",
                                        Table,
                                        Replace(WorkEmail, "'", "''")
                                     ))
@@ -38,11 +38,10 @@ Partial Public Class TeacherProxy
         Dim Table As String = If(Me.UseMasterDatabase, "tblTeacherMaster", "tblTeacher")
 
         ' Every one of the six fields must match exactly for a teacher to be returned.
-        ' String.Format writes the Boolean as the text True or False, and that text is what
-        ' gets compared.
+        ' Individual is stored as 0 or 1, so it is compared as a number.
         Return Await Me.TeacherLookupAsync(String.Format(
-                                       Table & ".Individual = '{0}' And " & Table & ".ContactName = '{1}' And " & Table & ".FirstName = '{2}' And " & Table & ".LastName = '{3}' And " & Table & ".Email = '{4}' And " & Table & ".FinanceEmail = '{5}'",
-                                       Individual,
+                                       "Individual = {0} And ContactName = '{1}' And FirstName = '{2}' And LastName = '{3}' And Email = '{4}' And FinanceEmail = '{5}'",
+                                       If(Individual, 1, 0),
                                        Replace(ContactName, "'", "''"),
                                        Replace(FirstName, "'", "''"),
                                        Replace(LastName, "'", "''"),
