@@ -32,6 +32,7 @@ Public Class TortenixBaseProxy
     ''' </summary>
     Protected Shared Property SecureHttpClient As Func(Of Task(Of HttpClient))
     Private Shared ReadOnly HttpClientLock As New Object()
+    Private Shared ReadOnly SyncConnectionsLock As New Object()
 
     Public Shared Sub SetWebAccessDefaults(GetHttpClient As Func(Of Task(Of HttpClient)))
 
@@ -179,20 +180,21 @@ Public Class TortenixBaseProxy
                         If (item.ContainsKey(ColName)) Then
                             ' Values arrive as JsonElement, so ToString gives the element's text;
                             ' for example, a JSON number 12 gives "12".
-                            vl = item(ColName).ToString
+                            vl = item(ColName)?.ToString()
                         Else
                             vl = Nothing
                         End If
 
 
                         If ToTypeAs = GetType(Integer) Then
-                            ' Parsing uses the current culture. A missing key or unparsable text,
-                            ' such as "abc" for System.Int32, stores DBNull.
+                            ' Single, Double and Decimal parse in the invariant culture of the JSON
+                            ' text. A missing key, a JSON null or unparsable text, such as "abc"
+                            ' for System.Int32, stores DBNull.
                             row(ColName) = If(Integer.TryParse(vl, Nothing), Integer.Parse(vl), DBNull.Value)
                         ElseIf ToTypeAs = GetType(Long) Then
                             row(ColName) = If(Int64.TryParse(vl, Nothing), Int64.Parse(vl), DBNull.Value)
                         ElseIf ToTypeAs = GetType(Single) Then
-                            row(ColName) = If(Single.TryParse(vl, Nothing), Single.Parse(vl), DBNull.Value)
+                            row(ColName) = If(Single.TryParse(vl, NumberStyles.Float Or NumberStyles.AllowThousands, CultureInfo.InvariantCulture, Nothing), Single.Parse(vl, CultureInfo.InvariantCulture), DBNull.Value)
                         ElseIf ToTypeAs = GetType(Int16) Then
                             row(ColName) = If(Int16.TryParse(vl, Nothing), Int16.Parse(vl), DBNull.Value)
                         ElseIf ToTypeAs = GetType(Integer) Then
@@ -202,9 +204,9 @@ Public Class TortenixBaseProxy
                         ElseIf ToTypeAs = GetType(Byte) Then
                             row(ColName) = If(Byte.TryParse(vl, Nothing), Byte.Parse(vl), DBNull.Value)
                         ElseIf ToTypeAs = GetType(Double) Then
-                            row(ColName) = If(Double.TryParse(vl, Nothing), Double.Parse(vl), DBNull.Value)
+                            row(ColName) = If(Double.TryParse(vl, NumberStyles.Float Or NumberStyles.AllowThousands, CultureInfo.InvariantCulture, Nothing), Double.Parse(vl, CultureInfo.InvariantCulture), DBNull.Value)
                         ElseIf ToTypeAs = GetType(Decimal) Then
-                            row(ColName) = If(Decimal.TryParse(vl, Nothing), Decimal.Parse(vl), DBNull.Value)
+                            row(ColName) = If(Decimal.TryParse(vl, NumberStyles.Number, CultureInfo.InvariantCulture, Nothing), Decimal.Parse(vl, CultureInfo.InvariantCulture), DBNull.Value)
                         ElseIf ToTypeAs = GetType(Boolean) Then
                             row(ColName) = If(Boolean.TryParse(vl, Nothing), Boolean.Parse(vl), DBNull.Value)
                         ElseIf ToTypeAs = GetType(DateTime) Then
@@ -263,14 +265,22 @@ Public Class TortenixBaseProxy
         ' Waits while more than 8 sync calls are counted, checking again every 4 seconds. A call
         ' goes ahead once the count is 8 or less and then adds itself, so the gate lets up to 9
         ' through.
-        While CurrentSyncConnections > 8
-            retryCount += 1
-            Await Task.Delay(4000)
+        Dim entered As Boolean = False
+        While Not entered
+            SyncLock SyncConnectionsLock
+                If CurrentSyncConnections <= 8 Then
+                    CurrentSyncConnections += 1
+                    entered = True
+                End If
+            End SyncLock
+            If Not entered Then
+                retryCount += 1
+                Await Task.Delay(4000)
+            End If
         End While
 
         'Expected to hit multiple users pulling their own data, 
         'May have multiple machines running at same time, also p2p process.
-        CurrentSyncConnections += 1
 
         Dim OutParam = New ServerLKModelListReplyContext(Of L)
 
@@ -330,7 +340,9 @@ Public Class TortenixBaseProxy
         End Try
 
         'Let this part run outside of sync background processes...quick fix.
-        CurrentSyncConnections -= 1
+        SyncLock SyncConnectionsLock
+            CurrentSyncConnections -= 1
+        End SyncLock
 
 
         Return OutParam
