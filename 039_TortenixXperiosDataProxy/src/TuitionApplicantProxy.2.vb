@@ -143,19 +143,21 @@ Partial Public Class TuitionApplicantProxy
 	Public Async Function TuitionApplicantLookupByActivityPlanAcademicYearAsync(ByVal ActivityPlan As Guid, ByVal AcademicYear As Guid) As Task(Of ServerLKModelListReplyContext(Of LKTuitionApplicantModel))
 		Dim tableName = If(UseMasterDatabase, "tblTuitionApplicantMaster", "tblTuitionApplicant")
 		' Filters are qualified with tblTuitionApplicantMaster when UseMasterDatabase is set; the
-		' waiting lookups below always use tblTuitionApplicant.
+		' waiting lookups below do the same.
 		Dim result = Await TuitionApplicantLookupAsync(String.Format(tableName & ".ActivityPlan = '{0}' And " & tableName & ".AcademicYear = '{1}'", ActivityPlan, AcademicYear))
 		Return result
 	End Function
 
 	Public Async Function TuitionApplicantLookupWaitingByVenueContactIDAsync(ByVal VenueContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKTuitionApplicantModel))
 		' Only applicants with status W, Q, L or T count as waiting here.
-		Dim result = Await TuitionApplicantLookupAsync(String.Format("tblTuitionApplicant.VenueContactID = '{0}' and tblTuitionApplicant.Status in ('W','Q','L','T')", VenueContactID))
+		Dim tableName = If(UseMasterDatabase, "tblTuitionApplicantMaster", "tblTuitionApplicant")
+		Dim result = Await TuitionApplicantLookupAsync(String.Format(tableName & ".VenueContactID = '{0}' and " & tableName & ".Status in ('W','Q','L','T')", VenueContactID))
 		Return result
 	End Function
 
 	Public Async Function TuitionApplicantLookupWaitingByTeacherIDAsync(ByVal TeacherID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKTuitionApplicantModel))
-		Dim result = Await TuitionApplicantLookupAsync(String.Format("tblTuitionApplicant.TeacherID = '{0}' and tblTuitionApplicant.Status in ('W','Q','L','T')", TeacherID))
+		Dim tableName = If(UseMasterDatabase, "tblTuitionApplicantMaster", "tblTuitionApplicant")
+		Dim result = Await TuitionApplicantLookupAsync(String.Format(tableName & ".TeacherID = '{0}' and " & tableName & ".Status in ('W','Q','L','T')", TeacherID))
 		Return result
 	End Function
 
