@@ -431,14 +431,15 @@ Public Class StudyProxy
 
     Public Async Function StudyNextCodeAsync() As Task(Of ServerReplyContext)
         Dim localReply As New ServerReplyContext
+        Dim TableName = If(Me.UseMasterDatabase, "tblStudyMaster", "tblStudy")
 
         Using cn As New DatabaseConnection
 
             ' Takes the digits before the first hyphen of each StudyCode that contains one, casts
             ' them to a number and adds 1 to the largest. With no such codes, ifnull gives
             ' 1000000, so the first code is 1000001. With codes "1000042-A" and "1000007-B" the
-            ' result is 1000043. The query always reads tblStudy, whatever UseMasterDatabase is.
-            Using cmd As New SqliteCommand("select ifnull(max(Cast(substr(StudyCode,1,instr(StudyCode,'-')-1) as decimal)),1000000)+1 from tblStudy where StudyCode like '%-%'", cn.Connection)
+            ' result is 1000043. The query reads tblStudy, or tblStudyMaster when UseMasterDatabase is set.
+            Using cmd As New SqliteCommand("select ifnull(max(Cast(substr(StudyCode,1,instr(StudyCode,'-')-1) as decimal)),1000000)+1 from " & TableName & " where StudyCode like '%-%'", cn.Connection)
                 Try
                     cmd.CommandType = CommandType.Text
                     ' ExecuteScalarAsync returns an Object that is converted to Integer here. A
