@@ -151,11 +151,11 @@ Public Class SubjectLanguageProxy
                         getCmd.CommandType = CommandType.Text
                         ' RecordDeleted is not part of this update, so a row already flagged as
                         ' deleted stays flagged when it is resynced.
-                        Dim updateCmd As New SqliteCommand("Update " & m_TableName & " Set [SubjectLanguage] = @SubjectLanguage,[Subject] = @Subject,[Language] = @Language,[SubjectDsc] = @SubjectDsc,[ModifiedDateTime] = @ModifiedDateTime, [LastSyncDateTime] = @LastSyncDateTime Where  [SubjectLanguage]= @SubjectLanguage", DBConn.Connection, DBTrans)
+                        Using updateCmd As New SqliteCommand("Update " & m_TableName & " Set [SubjectLanguage] = @SubjectLanguage,[Subject] = @Subject,[Language] = @Language,[SubjectDsc] = @SubjectDsc,[ModifiedDateTime] = @ModifiedDateTime, [LastSyncDateTime] = @LastSyncDateTime Where  [SubjectLanguage]= @SubjectLanguage", DBConn.Connection, DBTrans)
                         updateCmd.CommandType = CommandType.Text
                         ' New rows always start with RecordDeleted = 0, so they show up in the
                         ' lookups straight away.
-                        Dim insertCmd As New SqliteCommand("Insert into " & m_TableName & "([SubjectLanguage],[Subject],[Language],[SubjectDsc],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted]) values (@SubjectLanguage,@Subject,@Language,@SubjectDsc,@ModifiedDateTime,@LastSyncDateTime,0)", DBConn.Connection, DBTrans)
+                        Using insertCmd As New SqliteCommand("Insert into " & m_TableName & "([SubjectLanguage],[Subject],[Language],[SubjectDsc],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted]) values (@SubjectLanguage,@Subject,@Language,@SubjectDsc,@ModifiedDateTime,@LastSyncDateTime,0)", DBConn.Connection, DBTrans)
                         insertCmd.CommandType = CommandType.Text
                         For Each SubjectLanguageObj In SubjectLanguageModels
                             Dim m_Record As Boolean = False
@@ -238,6 +238,8 @@ Public Class SubjectLanguageProxy
                             End If
 
                         Next
+                        End Using
+                        End Using
                     End Using
                 Catch ex As Exception
                     m_ReturnContext.Success = False
