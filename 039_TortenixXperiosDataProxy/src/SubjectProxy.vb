@@ -128,7 +128,7 @@ Public Class SubjectProxy
             tn += "Master"
         End If
         Using dbc As New DatabaseConnection
-            Dim tReply = dbc.Connection.BeginTransaction(True)
+            Using tReply = dbc.Connection.BeginTransaction(True)
 
             ' The three commands share one connection and transaction and are reused for every
             ' model. Parameters are cleared before each row so values from the previous model do
@@ -136,11 +136,11 @@ Public Class SubjectProxy
             Using CheckCommand As New Microsoft.Data.Sqlite.SqliteCommand("Select [Subject] from " & tn & " where Subject = @Subject", dbc.Connection, tReply)
                 CheckCommand.CommandType = CommandType.Text
 
-                Dim uCommand As New Microsoft.Data.Sqlite.SqliteCommand("Update " & tn & " Set [Subject] = @Subject,[SubjectDsc] = @SubjectDsc,[ResourceGroup] = @ResourceGroup,[Archive] = @Archive,[ModifiedDateTime] = @ModifiedDateTime, [LastSyncDateTime] = @LastSyncDateTime Where  [Subject]= @Subject", dbc.Connection, tReply)
+                Using uCommand As New Microsoft.Data.Sqlite.SqliteCommand("Update " & tn & " Set [Subject] = @Subject,[SubjectDsc] = @SubjectDsc,[ResourceGroup] = @ResourceGroup,[Archive] = @Archive,[ModifiedDateTime] = @ModifiedDateTime, [LastSyncDateTime] = @LastSyncDateTime Where  [Subject]= @Subject", dbc.Connection, tReply)
                 uCommand.CommandType = CommandType.Text
                 ' New rows always start with RecordDeleted = 0. The update never touches
                 ' RecordDeleted, so a soft-deleted row stays hidden even after it is updated.
-                Dim iCommand As New Microsoft.Data.Sqlite.SqliteCommand("Insert into " & tn & "([Subject],[SubjectDsc],[ResourceGroup],[Archive],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted]) values (@Subject,@SubjectDsc,@ResourceGroup,@Archive,@ModifiedDateTime,@LastSyncDateTime,0)", dbc.Connection, tReply)
+                Using iCommand As New Microsoft.Data.Sqlite.SqliteCommand("Insert into " & tn & "([Subject],[SubjectDsc],[ResourceGroup],[Archive],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted]) values (@Subject,@SubjectDsc,@ResourceGroup,@Archive,@ModifiedDateTime,@LastSyncDateTime,0)", dbc.Connection, tReply)
                 iCommand.CommandType = CommandType.Text
                 Try
                     For Each SubjectModel In SubjectModels
@@ -229,6 +229,9 @@ Public Class SubjectProxy
                 End Try
 
                 tReply.Commit()
+                End Using
+                End Using
+            End Using
             End Using
 
         End Using
