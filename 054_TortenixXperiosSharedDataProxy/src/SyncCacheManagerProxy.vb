@@ -45,10 +45,11 @@ Public Class SyncCacheManagerProxy
         Dim objSharedData As New DatabaseCacheModel()
 
         ' Shared data comes from the master database, requested with SharedOnly set to True.
-        ' The flag is set back to False after a successful reply.
+        ' The flag is set back to False afterwards, whether the reply succeeds or not.
         If (IncludeSharedData = True) Then
             'Set master database...
             Me.UseMasterDatabase = True
+            Try
 
             QueryString = String.Format(New CultureInfo("en-GB"), "&LastSyncDateTime={0:yyyy-MM-dd HH:mm:ss.fff}&SharedOnly={1}", LastSyncDateTime, True)
             Dim objSharedReply = Await GetObjectAsync(Of DatabaseCacheModel)("syncCacheManager/GetCacheChangedList", QueryString).ConfigureAwait(False)
@@ -59,8 +60,10 @@ Public Class SyncCacheManagerProxy
 
             objSharedData = objSharedReply.ReplyObject
 
+            Finally
             'Reset Database.
             Me.UseMasterDatabase = False
+            End Try
         End If
 
         ' Scalar fields come only from the master reply. Union merges the two lists and drops
