@@ -239,6 +239,10 @@ Partial Public Class TortenixFormItemProxy
                     RVal.ErrorContext = GetErrorContext(E, MethodBase.GetCurrentMethod.ToString)
                     RVal.ErrorContext.AdditionalInformation = "Connection String : " & DBConn.Connection.ConnectionString
                     Return RVal
+                Finally
+                    CheckCMD.Dispose()
+                    UpdateCMD.Dispose()
+                    AddCMD.Dispose()
                 End Try
                 trns.Commit()
             End Using
