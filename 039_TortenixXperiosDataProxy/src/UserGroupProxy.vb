@@ -130,12 +130,12 @@ Partial Public Class UserGroupProxy
                     Dim exists As Boolean
                     ' The three commands are built once and reused for every item; only their
                     ' parameters are cleared and re-added per item.
-                    Dim cmdCheck As Microsoft.Data.Sqlite.SqliteCommand = New Microsoft.Data.Sqlite.SqliteCommand("Select [UserGroup] from " & localTableName & " where UserGroup = @UserGroup", DBCon.Connection, Trans)
+                    Using cmdCheck As Microsoft.Data.Sqlite.SqliteCommand = New Microsoft.Data.Sqlite.SqliteCommand("Select [UserGroup] from " & localTableName & " where UserGroup = @UserGroup", DBCon.Connection, Trans)
                     cmdCheck.CommandType = CommandType.Text
-                    Dim cmdUpdate As Microsoft.Data.Sqlite.SqliteCommand = New Microsoft.Data.Sqlite.SqliteCommand("Update " & localTableName & " Set [UserGroup] = @UserGroup,[UserGroupDsc] = @UserGroupDsc,[Archive] = @Archive,[ModifiedDateTime] = @ModifiedDateTime, [LastSyncDateTime] = @LastSyncDateTime Where  [UserGroup]= @UserGroup", DBCon.Connection, Trans)
+                    Using cmdUpdate As Microsoft.Data.Sqlite.SqliteCommand = New Microsoft.Data.Sqlite.SqliteCommand("Update " & localTableName & " Set [UserGroup] = @UserGroup,[UserGroupDsc] = @UserGroupDsc,[Archive] = @Archive,[ModifiedDateTime] = @ModifiedDateTime, [LastSyncDateTime] = @LastSyncDateTime Where  [UserGroup]= @UserGroup", DBCon.Connection, Trans)
                     cmdUpdate.CommandType = CommandType.Text
                     ' New rows always start with RecordDeleted = 0 so the lookups show them.
-                    Dim cmdInsert As Microsoft.Data.Sqlite.SqliteCommand = New Microsoft.Data.Sqlite.SqliteCommand("Insert into " & localTableName & "([UserGroup],[UserGroupDsc],[Archive],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted]) values (@UserGroup,@UserGroupDsc,@Archive,@ModifiedDateTime,@LastSyncDateTime,0)", DBCon.Connection, Trans)
+                    Using cmdInsert As Microsoft.Data.Sqlite.SqliteCommand = New Microsoft.Data.Sqlite.SqliteCommand("Insert into " & localTableName & "([UserGroup],[UserGroupDsc],[Archive],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted]) values (@UserGroup,@UserGroupDsc,@Archive,@ModifiedDateTime,@LastSyncDateTime,0)", DBCon.Connection, Trans)
                     cmdInsert.CommandType = CommandType.Text
 
                     For Each item In UserGroupModels
@@ -209,6 +209,9 @@ Partial Public Class UserGroupProxy
 
 
                     Next
+                    End Using
+                    End Using
+                    End Using
 
                 Catch ex As Exception
                     rc.Success = False
