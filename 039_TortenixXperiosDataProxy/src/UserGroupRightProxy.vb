@@ -325,6 +325,10 @@ Partial Public Class UserGroupRightProxy : Inherits TortenixBaseProxy
                     'Return
                     Return srcReturn
 
+                Finally
+                    cmdCheck.Dispose()
+                    cmdUpdate.Dispose()
+                    cmdInsert.Dispose()
                 End Try
 
                 'Commit
