@@ -79,7 +79,7 @@ Partial Public Class GroupMemberProxy
     Public Async Function GroupMemberLookupWaitingAsync() As Task(Of ServerLKModelListReplyContext(Of LKGroupMemberModel))
         Dim b As Boolean = UseMasterDatabase
         ' "Waiting" covers both the 'W' and 'L' statuses.
-        Return Await GroupMemberLookupAsync("tblGroupMember.Status in ('W','L')")
+        Return Await GroupMemberLookupAsync(If(b, "tblGroupMemberMaster", "tblGroupMember") & ".Status in ('W','L')")
     End Function
 
     Public Async Function GetGroupMemberModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
