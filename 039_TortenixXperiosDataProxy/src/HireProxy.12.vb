@@ -35,17 +35,20 @@ Partial Public Class HireProxy : Inherits TortenixBaseProxy
     End Function
 
     Public Async Function HireLookupActiveAsync() As Task(Of ServerLKModelListReplyContext(Of LKHireModel))
-        Return Await HireLookupAsync($"tblHire.Status in ('A','R') and tblHire.FinishDate is Null and tblHire.RecordDeleted=0")
+        Dim tableName As String = If(UseMasterDatabase, "tblHireMaster", "tblHire")
+        Return Await HireLookupAsync($"{tableName}.Status in ('A','R') and {tableName}.FinishDate is Null and {tableName}.RecordDeleted=0")
     End Function
 
     Public Async Function HireLookupTerminatedAsync() As Task(Of ServerLKModelListReplyContext(Of LKHireModel))
         ' Status A or R with a FinishDate but no ProgressedTo value, so finished hires that
         ' moved on are left out.
-        Return Await HireLookupAsync($"tblHire.Status in ('A','R') and tblHire.FinishDate is not Null and ProgressedTo is Null and tblHire.RecordDeleted=0")
+        Dim tableName As String = If(UseMasterDatabase, "tblHireMaster", "tblHire")
+        Return Await HireLookupAsync($"{tableName}.Status in ('A','R') and {tableName}.FinishDate is not Null and ProgressedTo is Null and {tableName}.RecordDeleted=0")
     End Function
 
     Public Async Function HireLookupAwaitingAcceptanceAsync() As Task(Of ServerLKModelListReplyContext(Of LKHireModel))
         ' Only status A counts here, unlike the active list, which also takes R.
-        Return Await HireLookupAsync($"tblHire.Status in ('A') and tblHire.FinishDate is Null and tblHire.AcceptedDate is Null and tblHire.RecordDeleted=0")
+        Dim tableName As String = If(UseMasterDatabase, "tblHireMaster", "tblHire")
+        Return Await HireLookupAsync($"{tableName}.Status in ('A') and {tableName}.FinishDate is Null and {tableName}.AcceptedDate is Null and {tableName}.RecordDeleted=0")
     End Function
 End Class
