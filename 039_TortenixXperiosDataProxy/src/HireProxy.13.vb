@@ -17,7 +17,8 @@ Partial Public Class HireProxy
 	''' </summary>
 	Public Async Function HireLookupWaitingAsync() As Task(Of ServerLKModelListReplyContext(Of LKHireModel))
 
-		Dim FilterString As String = "tblHire.Status in ('W','L') and tblHire.FinishDate is Null and tblHire.AcceptedDate is Null and tblHire.RecordDeleted=0"
+		Dim TableName As String = If(UseMasterDatabase, "tblHireMaster", "tblHire")
+		Dim FilterString As String = $"{TableName}.Status in ('W','L') and {TableName}.FinishDate is Null and {TableName}.AcceptedDate is Null and {TableName}.RecordDeleted=0"
 		Dim ctx As ServerLKModelListReplyContext(Of LKHireModel) = Await HireLookupAsync(FilterString)
 		Return ctx
 	End Function
@@ -29,22 +30,23 @@ Partial Public Class HireProxy
 
 		Dim FilterString As String
 		Dim ctx As ServerLKModelListReplyContext(Of LKHireModel)
+		Dim TableName As String = If(UseMasterDatabase, "tblHireMaster", "tblHire")
 
 		If ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Pupil Then
 
-			FilterString = "ServiceTypeCategory = 8 and tblHire.Status = 'A' and tblHire.ResourcesAssigned=0 and tblHire.FinishDate is Null and " &
-						   "tblHire.RecordDeleted=0 and ProgressedTo is null"
+			FilterString = $"ServiceTypeCategory = 8 and {TableName}.Status = 'A' and {TableName}.ResourcesAssigned=0 and {TableName}.FinishDate is Null and " &
+						   $"{TableName}.RecordDeleted=0 and ProgressedTo is null"
 			ctx = Await HireLookupAsync(FilterString)
 
 		ElseIf ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.School Then
 
-			FilterString = "ServiceTypeCategory = 6 and tblHire.Status = 'A' and tblHire.ResourcesAssigned=0 and tblHire.FinishDate is Null and " &
-						   "tblHire.RecordDeleted=0 and ProgressedTo is null"
+			FilterString = $"ServiceTypeCategory = 6 and {TableName}.Status = 'A' and {TableName}.ResourcesAssigned=0 and {TableName}.FinishDate is Null and " &
+						   $"{TableName}.RecordDeleted=0 and ProgressedTo is null"
 			ctx = Await HireLookupAsync(FilterString)
 
 		Else
 			' Any category other than Pupil or School applies no category filter.
-			FilterString = "tblHire.Status = 'A' and tblHire.ResourcesAssigned=0 and tblHire.FinishDate is Null and tblHire.RecordDeleted=0 and ProgressedTo is null"
+			FilterString = $"{TableName}.Status = 'A' and {TableName}.ResourcesAssigned=0 and {TableName}.FinishDate is Null and {TableName}.RecordDeleted=0 and ProgressedTo is null"
 			ctx = Await HireLookupAsync(FilterString)
 
 		End If
