@@ -152,7 +152,7 @@ Public Class IssueProxy
 			C.IssueClassificationDsc,
 			T.IssueTeamDsc,
 			CC.ContactName as CustomerName,
-			CA.FirstName + ' ' + CA.LastName as AllocatedToName
+			CA.FirstName || ' ' || CA.LastName as AllocatedToName
 			from [tblIssue]
 			inner join tblIssueSeverity S on S.IssueSeverity=[tblIssue].IssueSeverity
 			inner join tblIssueArea A on A.IssueArea=[tblIssue].IssueArea
@@ -390,6 +390,9 @@ Public Class IssueProxy
 						ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod().ToString)
 						ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & DBCMain.Connection.ConnectionString
 						Return ReplyContext
+					Finally
+						UpdCmd.Dispose()
+						InsCmd.Dispose()
 					End Try
 
 
