@@ -247,7 +247,7 @@ A.IssueAreaDsc,
 C.IssueClassificationDsc,
 T.IssueTeamDsc,
 CC.ContactName as CustomerName,
-CA.FirstName + ' ' + CA.LastName as AllocatedToName
+CA.FirstName || ' ' || CA.LastName as AllocatedToName
 from [tblIssue]
 inner join tblIssueSeverity S on S.IssueSeverity=[tblIssue].IssueSeverity
 inner join tblIssueArea A on A.IssueArea=[tblIssue].IssueArea
