@@ -149,6 +149,7 @@ Public Class IssueClassificationProxy
                         ReturnObject.Success = False
                         ReturnObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                         ReturnObject.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLITEcmdCheckExists)
+                        tran.Rollback()
                         Return ReturnObject
                     End Try
                     If Found Then
@@ -169,6 +170,7 @@ Public Class IssueClassificationProxy
                             ReturnObject.Success = False
                             ReturnObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                             ReturnObject.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLITEcmdUpdate)
+                            tran.Rollback()
                             Return ReturnObject
                         End Try
                     Else
@@ -189,6 +191,7 @@ Public Class IssueClassificationProxy
                             ReturnObject.Success = False
                             ReturnObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                             ReturnObject.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLITEcmdInsert)
+                            tran.Rollback()
                             Return ReturnObject
                         End Try
 
@@ -198,6 +201,7 @@ Public Class IssueClassificationProxy
                 ReturnObject.Success = False
                 ReturnObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                 ReturnObject.ErrorContext.AdditionalInformation = "Connection String : " & c.Connection.ConnectionString
+                tran.Rollback()
                 Return ReturnObject
             End Try
             tran.Commit()
