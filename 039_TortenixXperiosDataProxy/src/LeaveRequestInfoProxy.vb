@@ -178,6 +178,7 @@ Public Class LeaveRequestInfoProxy
                                     ReturnObject.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cCreateNewCommand)
                                     ' A failed existence check stops the batch and returns the
                                     ' error with the command text.
+                                    ctransaction.Rollback()
                                     Return ReturnObject
                                 End Try
 
@@ -213,6 +214,7 @@ Public Class LeaveRequestInfoProxy
                                         ReturnObject.Success = False
                                         ReturnObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                         ReturnObject.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cUpdateCommand)
+                                        ctransaction.Rollback()
                                         Return ReturnObject
                                     End Try
 
@@ -249,6 +251,7 @@ Public Class LeaveRequestInfoProxy
                                         ReturnObject.Success = False
                                         ReturnObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                         ReturnObject.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cInsertCommand)
+                                        ctransaction.Rollback()
                                         Return ReturnObject
                                     End Try
 
@@ -261,6 +264,7 @@ Public Class LeaveRequestInfoProxy
                             ' Any other failure is reported with the connection string instead of
                             ' a command.
                             ReturnObject.ErrorContext.AdditionalInformation = "Connection String : " & ccn.Connection.ConnectionString
+                            ctransaction.Rollback()
                             Return ReturnObject
                         End Try
                         ctransaction.Commit()
