@@ -160,6 +160,7 @@ Partial Public Class LeaveTypeProxy
                         srr.Success = False
                         srr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                         srr.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(Checkcmd)
+                        sqlTrans.Rollback()
                         Return srr
                     End Try
                     If RecordExists = True Then
@@ -189,6 +190,7 @@ Partial Public Class LeaveTypeProxy
                             srr.Success = False
                             srr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                             srr.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(Updatecmd)
+                            sqlTrans.Rollback()
                             Return srr
                         End Try
                     Else
@@ -215,6 +217,7 @@ Partial Public Class LeaveTypeProxy
                             srr.Success = False
                             srr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                             srr.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(Insertcmd)
+                            sqlTrans.Rollback()
                             Return srr
                         End Try
                     End If
@@ -223,6 +226,7 @@ Partial Public Class LeaveTypeProxy
                 srr.Success = False
                 srr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                 srr.ErrorContext.AdditionalInformation = "Connection String : " & dbConn.Connection.ConnectionString
+                sqlTrans.Rollback()
                 Return srr
             End Try
             sqlTrans.Commit()
