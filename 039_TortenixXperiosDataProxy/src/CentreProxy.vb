@@ -319,6 +319,7 @@ Public Class CentreProxy
 									returnContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
 									returnContext.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(checkID)
 
+									tranasction.Rollback()
 									Return returnContext
 
 								End Try
@@ -358,6 +359,7 @@ Public Class CentreProxy
 										returnContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
 										returnContext.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(updateCommand)
 
+										tranasction.Rollback()
 										Return returnContext
 
 									End Try
@@ -387,6 +389,7 @@ Public Class CentreProxy
 										returnContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
 										returnContext.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(insertCommand)
 
+										tranasction.Rollback()
 										Return returnContext
 
 									End Try
@@ -398,6 +401,7 @@ Public Class CentreProxy
 							returnContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
 							returnContext.ErrorContext.AdditionalInformation = "Connection String : " & DatabaseConnection.Connection.ConnectionString
 
+							tranasction.Rollback()
 							Return returnContext
 
 						End Try
