@@ -210,6 +210,7 @@ Inherits TortenixBaseProxy
                                     reply.Success = False
                                     reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                     reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(selDataCommand)
+                                    dbTrans.Rollback()
                                     Return reply
                                 End Try
                                 If AuditionApplicantItemModelExists Then
@@ -248,6 +249,7 @@ Inherits TortenixBaseProxy
                                         reply.Success = False
                                         reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                         reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(updateDataCommand)
+                                        dbTrans.Rollback()
                                         Return reply
                                     End Try
                                 Else
@@ -280,6 +282,7 @@ Inherits TortenixBaseProxy
                                         reply.Success = False
                                         reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                         reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertDataCommand)
+                                        dbTrans.Rollback()
                                         Return reply
                                     End Try
                                 End If
@@ -288,6 +291,7 @@ Inherits TortenixBaseProxy
                             reply.Success = False
                             reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                             reply.ErrorContext.AdditionalInformation = "Connection String : " & dc.Connection.ConnectionString
+                            dbTrans.Rollback()
                             Return reply
                         End Try
                         dbTrans.Commit()
