@@ -194,6 +194,7 @@ Public Partial Class VisionAssignmentItemProxy
                                     Reply.Success = False
                                     Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                     Reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlCheck)
+                                    trn.Rollback()
                                     Return Reply
                                 End Try
 
@@ -226,6 +227,7 @@ Public Partial Class VisionAssignmentItemProxy
                                         Reply.Success = False
                                         Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                         Reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SqlUpdate)
+                                        trn.Rollback()
                                         Return Reply
                                     End Try
                                 Else
@@ -254,6 +256,7 @@ Public Partial Class VisionAssignmentItemProxy
                                         Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                         Reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SqlInsert)
                                         ' Returning before the commit rolls back the rows written earlier in this batch.
+                                        trn.Rollback()
                                         Return Reply
                                     End Try
                                 End If
@@ -265,6 +268,7 @@ Public Partial Class VisionAssignmentItemProxy
                             Reply.Success = False
                             Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                             Reply.ErrorContext.AdditionalInformation = "Connection String : " & Db.Connection.ConnectionString
+                            trn.Rollback()
                             Return Reply
                         End Try
                         'Insert or Update records as required
