@@ -37,7 +37,7 @@ Public Class LearningDurationProxy
     ''' <summary>
     ''' ReplyObject is True when the table already existed at VersionNo. It is False when the
     ''' table was dropped and recreated in this call. Success is False when the version read,
-    ''' the existence check or the drop failed.
+    ''' the existence check, the drop or a create statement failed.
     ''' </summary>
     Public Function ValidateLocalTable() As ServerObjectReplyContext(Of Boolean)
 
