@@ -626,8 +626,8 @@ Public Class LibraryItemProxy
             Table = "tblLibraryItem"
         End If
 
-        ' The Boolean is written into the predicate as the text True or False.
-        Dim replyObject = Await LibraryItemLookupAsync(String.Format(Table & ".TrainingContent = '{0}'", TrainingContent))
+        ' The Boolean is written into the predicate as 1 or 0.
+        Dim replyObject = Await LibraryItemLookupAsync(String.Format(Table & ".TrainingContent = {0}", If(TrainingContent, 1, 0)))
         Return replyObject
 
     End Function
