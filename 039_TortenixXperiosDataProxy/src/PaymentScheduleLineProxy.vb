@@ -239,6 +239,10 @@ Partial Public Class PaymentScheduleLineProxy
                     ' database file was being used.
                     rc.ErrorContext.AdditionalInformation = "Connection String : " & dbc.Connection.ConnectionString
                     Return rc
+                Finally
+                    checkCommand.Dispose()
+                    updateCommand.Dispose()
+                    insertCommand.Dispose()
                 End Try
                 'Commit the transaction
                 trans.Commit()
