@@ -52,9 +52,9 @@ Public Class PayScalePointProxy
 	''' <summary>
 	''' Validates the Table structure for Table PayScalePoint.
 	''' </summary>
-	''' <returns>Returns a ServerObjectReplyContext where the Reply Object is True if the table structure was created or False if the table structure already existed.</returns>
+	''' <returns>Returns a ServerObjectReplyContext where the Reply Object is False if the table structure was created or True if the table structure already existed.</returns>
 	Public Function ValidateLocalTable() As ServerObjectReplyContext(Of Boolean)
-		'If the result is successful, then the System Object will contain False if the table structure already existed or will contain True if the table structure has to be created.
+		'If the result is successful, then the System Object will contain True if the table structure already existed or will contain False if the table structure has to be created.
 		Dim Result As New ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
 		Dim TableName As String = "tblPayScalePoint"
 		If UseMasterDatabase = True Then TableName &= "Master"
