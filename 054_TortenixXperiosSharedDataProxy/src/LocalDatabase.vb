@@ -406,6 +406,7 @@ Public Class LocalDatabase
                         End While
                     End Using
                 Catch ex As Exception
+                    ReturnStatus.Success = False
                     ReturnStatus.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     ReturnStatus.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlcmd)
                     ReturnStatus.ErrorContext.IsFatal = True
@@ -454,8 +455,12 @@ Public Class LocalDatabase
                         dbFileInfo.Delete()
                         Exit While
                     Catch ex As Exception
-                        Retval.SetFatalError("Delete Local Database", ex, "OpenLocalDatabase")
-                        Return Retval
+                        trys += 1
+                        If trys = 5 Then
+                            Retval.SetFatalError("Delete Local Database", ex, "OpenLocalDatabase")
+                            Return Retval
+                        End If
+                        Thread.Sleep(500)
                     End Try
                 End While
             End If
@@ -573,7 +578,7 @@ Download:
             Return RetVal
         End If
 
-        Dim LocalDatabaseName As String = LocalDatabasePath & "/TortenixLocal_" & CustomerNo & ".sync"
+        Dim LocalDatabaseName As String = If(IsMobile, LocalDatabasePath & "/TortenixMobile_" & CustomerNo & ".sync", LocalDatabasePath & "/TortenixLocal_" & CustomerNo & ".sync")
         Dim TempDatabaseName As String = LocalDatabasePath & "/TortenixLocal_" & CustomerNo & ".upload"
         Dim ZipName As String = LocalDatabasePath & "/TortenixLocal_" & CustomerNo & ".zip"
 
@@ -593,9 +598,9 @@ Download:
                 File.Delete(ZipName)
             End If
             Using ZipF As ZipArchive = ZipFile.Open(ZipName, ZipArchiveMode.Create)
-                ' The entry is named like the live .sync file, so ExtractToDirectory in
+                ' The entry is named like the desktop .sync file, so ExtractToDirectory in
                 ' DownloadSyncDatabaseAsync recreates TortenixLocal_<CustomerNo>.sync directly in
-                ' LocalDatabasePath.
+                ' LocalDatabasePath; a mobile extracts it as TortenixMobile_<CustomerNo>.sync.
                 ZipF.CreateEntryFromFile(TempDatabaseName, "TortenixLocal_" & CustomerNo & ".sync", CompressionLevel.Optimal)
             End Using
             File.Delete(TempDatabaseName)
@@ -677,7 +682,11 @@ Download:
                 ' ExtractToDirectory does not overwrite, and an existing file with the same name
                 ' makes it throw. That is why OpenLocalDatabase deletes the local file before a
                 ' reset or version download.
-                Zip.ExtractToDirectory(LocalDatabasePath)
+                If IsMobile Then
+                    Zip.GetEntry("TortenixLocal_" & CustomerNo & ".sync").ExtractToFile(LocalDatabasePath & "/TortenixMobile_" & CustomerNo & ".sync")
+                Else
+                    Zip.ExtractToDirectory(LocalDatabasePath)
+                End If
             End Using
             ' The zip is removed only after a successful extraction.
             File.Delete(ZipFileName)
