@@ -132,7 +132,7 @@ Public Class ReleaseNoteProxy : Inherits TortenixBaseProxy
 		Using DBC As New DatabaseConnection
 
 			' True requests a deferred transaction, so SQLite takes the write lock at the first
-			' write rather than at begin. When the select or update catch returns early, the
+			' write rather than at begin. When the select, update or insert catch returns early, the
 			' transaction is never committed. Disposing it then rolls back every row written
 			' earlier in this call.
 			Using tActionQuery As SqliteTransaction = DBC.Connection.BeginTransaction(True)
