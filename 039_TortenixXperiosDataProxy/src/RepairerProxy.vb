@@ -268,7 +268,7 @@ End Function
 		if UseMasterDatabase = True then strTableName &= "Master"
 		Using dbConn as New DatabaseConnection
 			' Deferred transaction. Every row in the batch is checked and then updated or inserted
-			' inside it. A failed check or update returns before Commit, so disposing the
+			' inside it. A failed check, update or insert returns before Commit, so disposing the
 			' transaction discards the rows already written in this call.
 			Using dtTrans as SqliteTransaction = dbConn.Connection.BeginTransaction(True)
 				Dim CheckCMD as New SqliteCommand($"Select [RepairerID] from {strTableName} where RepairerID = @RepairerID", dbConn.Connection, dtTrans)
@@ -508,47 +508,47 @@ End Function
 	End Function
 	Public Async Function RepairerLookupByContactNameContactIDAsync(ByVal ContactName As String,ByVal ContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKRepairerModel))
         Dim PrimaryTableName as String = If(UseMasterDatabase=True,"tblRepairerMaster","tblRepairer")
-		Return Await RepairerLookupAsync($"{PrimaryTableName}.ContactName = '{SQLText(ContactName)}' And {PrimaryTableName}.ContactID = '{ContactID}'")
+		Return Await RepairerLookupAsync($"ContactName = '{SQLText(ContactName)}' And ContactID = '{ContactID}'")
 	End Function
 
 	Public Async Function RepairerLookupByLastNameContactIDAsync(ByVal LastName As String,ByVal ContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKRepairerModel))
         Dim PrimaryTableName as String = If(UseMasterDatabase=True,"tblRepairerMaster","tblRepairer")
-		Return Await RepairerLookupAsync($"{PrimaryTableName}.LastName = '{SQLText(LastName)}' And {PrimaryTableName}.ContactID = '{ContactID}'")
+		Return Await RepairerLookupAsync($"LastName = '{SQLText(LastName)}' And ContactID = '{ContactID}'")
 	End Function
 
 	Public Async Function RepairerLookupByPostCodeAsync(ByVal PostCode As String) As Task(Of ServerLKModelListReplyContext(Of LKRepairerModel))
         Dim PrimaryTableName as String = If(UseMasterDatabase=True,"tblRepairerMaster","tblRepairer")
-		Return Await RepairerLookupAsync($"{PrimaryTableName}.PostCode = '{SQLText(PostCode)}'")
+		Return Await RepairerLookupAsync($"PostCode = '{SQLText(PostCode)}'")
 	End Function
 
 	Public Async Function RepairerLookupByZendevioContactIDAsync(ByVal ZendevioContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKRepairerModel))
         Dim PrimaryTableName as String = If(UseMasterDatabase=True,"tblRepairerMaster","tblRepairer")
-		Return Await RepairerLookupAsync($"{PrimaryTableName}.ZendevioContactID = '{ZendevioContactID}'")
+		Return Await RepairerLookupAsync($"ZendevioContactID = '{ZendevioContactID}'")
 	End Function
 
 	Public Async Function RepairerLookupByTownAsync(ByVal Town As String) As Task(Of ServerLKModelListReplyContext(Of LKRepairerModel))
         Dim PrimaryTableName as String = If(UseMasterDatabase=True,"tblRepairerMaster","tblRepairer")
-		Return Await RepairerLookupAsync($"{PrimaryTableName}.Town = '{SQLText(Town)}'")
+		Return Await RepairerLookupAsync($"Town = '{SQLText(Town)}'")
 	End Function
 
 
 	
 	Public Async Function RepairerLookupByEmailAsync(ByVal Email As String) As Task(Of ServerLKModelListReplyContext(Of LKRepairerModel))
         Dim PrimaryTableName as String = If(UseMasterDatabase=True,"tblRepairerMaster","tblRepairer")
-		Return Await RepairerLookupAsync($"{PrimaryTableName}.Email = '{SQLText(Email)}'")
+		Return Await RepairerLookupAsync($"Email = '{SQLText(Email)}'")
 	End Function
 
 	
 	Public Async Function RepairerLookupByWorkEmailAsync(ByVal WorkEmail As String) As Task(Of ServerLKModelListReplyContext(Of LKRepairerModel))
         Dim PrimaryTableName as String = If(UseMasterDatabase=True,"tblRepairerMaster","tblRepairer")
-		Return Await RepairerLookupAsync($"{PrimaryTableName}.WorkEmail = '{SQLText(WorkEmail)}'")
+		Return Await RepairerLookupAsync($"WorkEmail = '{SQLText(WorkEmail)}'")
 	End Function
 
 	
 	Public Async Function RepairerLookupByIndividualContactNameFirstNameLastNameEmailFinanceEmailAsync(ByVal Individual As Boolean,ByVal ContactName As String,ByVal FirstName As String,ByVal LastName As String,ByVal Email As String,ByVal FinanceEmail As String) As Task(Of ServerLKModelListReplyContext(Of LKRepairerModel))
         Dim PrimaryTableName as String = If(UseMasterDatabase=True,"tblRepairerMaster","tblRepairer")
-		' Individual is interpolated as the text True or False inside quotes.
-		Return Await RepairerLookupAsync($"{PrimaryTableName}.Individual = '{Individual}' And {PrimaryTableName}.ContactName = '{SQLText(ContactName)}' And {PrimaryTableName}.FirstName = '{SQLText(FirstName)}' And {PrimaryTableName}.LastName = '{SQLText(LastName)}' And {PrimaryTableName}.Email = '{SQLText(Email)}' And {PrimaryTableName}.FinanceEmail = '{SQLText(FinanceEmail)}'")
+		' Individual is stored as 0 or 1, so it is compared as a number.
+		Return Await RepairerLookupAsync($"Individual = {If(Individual, 1, 0)} And ContactName = '{SQLText(ContactName)}' And FirstName = '{SQLText(FirstName)}' And LastName = '{SQLText(LastName)}' And Email = '{SQLText(Email)}' And FinanceEmail = '{SQLText(FinanceEmail)}'")
 	End Function
 
 #End Region
