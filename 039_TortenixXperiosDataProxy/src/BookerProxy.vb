@@ -496,39 +496,38 @@ Public Class BookerProxy
 
 		' Replace doubles single quotes so a value stays one SQL literal, e.g. O'Neil becomes
 		' 'O''Neil'.
-		Return Await BookerLookupAsync(TableName & ".ContactName = '" & Replace(ContactName, "'", "''") & "' And " & TableName & ".ContactID = '" & ContactID.ToString & "'")
+		Return Await BookerLookupAsync("ContactName = '" & Replace(ContactName, "'", "''") & "' And ContactID = '" & ContactID.ToString & "'")
 	End Function
 	Public Async Function BookerLookupByLastNameContactIDAsync(LastName As String, ContactID As Guid) As System.Threading.Tasks.Task(Of ServerLKModelListReplyContext(Of LKBookerModel))
 		Dim TableName = If(Me.UseMasterDatabase, "tblBookerMaster", "tblBooker")
 
-		Return Await BookerLookupAsync(TableName & ".LastName = '" & Replace(LastName, "'", "''") & "' And " & TableName & ".ContactID = '" & ContactID.ToString & "'")
+		Return Await BookerLookupAsync("LastName = '" & Replace(LastName, "'", "''") & "' And ContactID = '" & ContactID.ToString & "'")
 	End Function
 	Public Async Function BookerLookupByPostCodeAsync(PostCode As String) As System.Threading.Tasks.Task(Of ServerLKModelListReplyContext(Of LKBookerModel))
 		Dim TableName = If(Me.UseMasterDatabase, "tblBookerMaster", "tblBooker")
-		Return Await BookerLookupAsync(TableName & ".PostCode = '" & Replace(PostCode, "'", "''") & "'")
+		Return Await BookerLookupAsync("PostCode = '" & Replace(PostCode, "'", "''") & "'")
 	End Function
 	Public Async Function BookerLookupByZendevioContactIDAsync(ZendevioContactID As Guid) As System.Threading.Tasks.Task(Of ServerLKModelListReplyContext(Of LKBookerModel))
 		Dim TableName = If(Me.UseMasterDatabase, "tblBookerMaster", "tblBooker")
-		Return Await BookerLookupAsync(TableName & ".ZendevioContactID = '" & ZendevioContactID.ToString & "'")
+		Return Await BookerLookupAsync("ZendevioContactID = '" & ZendevioContactID.ToString & "'")
 	End Function
 
 	Public Async Function BookerLookupByTownAsync(Town As String) As System.Threading.Tasks.Task(Of ServerLKModelListReplyContext(Of LKBookerModel))
 		Dim TableName = If(Me.UseMasterDatabase, "tblBookerMaster", "tblBooker")
-		Return Await BookerLookupAsync(TableName & ".Town = '" & Replace(Town, "'", "''") & "'")
+		Return Await BookerLookupAsync("Town = '" & Replace(Town, "'", "''") & "'")
 	End Function
 	Public Async Function BookerLookupByEmailAsync(Email As String) As System.Threading.Tasks.Task(Of ServerLKModelListReplyContext(Of LKBookerModel))
 		Dim TableName = If(Me.UseMasterDatabase, "tblBookerMaster", "tblBooker")
-		Return Await BookerLookupAsync(TableName & ".Email = '" & Replace(Email, "'", "''") & "'")
+		Return Await BookerLookupAsync("Email = '" & Replace(Email, "'", "''") & "'")
 	End Function
 	Public Async Function BookerLookupByWorkEmailAsync(WorkEmail As String) As System.Threading.Tasks.Task(Of ServerLKModelListReplyContext(Of LKBookerModel))
 		Dim TableName = If(Me.UseMasterDatabase, "tblBookerMaster", "tblBooker")
-		Return Await BookerLookupAsync(TableName & ".WorkEmail = '" & Replace(WorkEmail, "'", "''") & "'")
+		Return Await BookerLookupAsync("WorkEmail = '" & Replace(WorkEmail, "'", "''") & "'")
 	End Function
 	Public Async Function BookerLookupByIndividualContactNameFirstNameLastNameEmailFinanceEmailAsync(Individual As Boolean, ContactName As String, FirstName As String, LastName As String, Email As String, FinanceEmail As String) As System.Threading.Tasks.Task(Of ServerLKModelListReplyContext(Of LKBookerModel))
 		Dim TableName = If(Me.UseMasterDatabase, "tblBookerMaster", "tblBooker")
-		' A Boolean concatenated into a string becomes True or False, so Individual is compared as
-		' that text.
-		Return Await BookerLookupAsync(TableName & ".Individual = '" & Individual & "' And " & TableName & ".ContactName = '" & Replace(ContactName, "'", "''") & "' And " & TableName & ".FirstName = '" & Replace(FirstName, "'", "''") & "' And " & TableName & ".LastName = '" & Replace(LastName, "'", "''") & "' And " & TableName & ".Email = '" & Replace(Email, "'", "''") & "' And " & TableName & ".FinanceEmail = '" & Replace(FinanceEmail, "'", "''") & "'")
+		' Individual is stored as 0 or 1, so it is compared as a number.
+		Return Await BookerLookupAsync("Individual = " & If(Individual, 1, 0) & " And ContactName = '" & Replace(ContactName, "'", "''") & "' And FirstName = '" & Replace(FirstName, "'", "''") & "' And LastName = '" & Replace(LastName, "'", "''") & "' And Email = '" & Replace(Email, "'", "''") & "' And FinanceEmail = '" & Replace(FinanceEmail, "'", "''") & "'")
 	End Function
 
 	''' <summary>
