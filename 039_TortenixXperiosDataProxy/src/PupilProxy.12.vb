@@ -11,11 +11,11 @@ Partial Public Class PupilProxy
 
     Public Async Function PupilLookupByZendevioContactIDAsync(ZendevioContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKPupilModel))
 
-        ' The column prefix follows UseMasterDatabase, so the filter names the same table the
-        ' lookup reads.
+        ' The contact columns come from the joined tblContact, which the pupil table lacks, so
+        ' they are not prefixed with the pupil table name.
         Dim TableName As String = If(UseMasterDatabase, "tblPupilMaster", "tblPupil")
         ' A Guid is formatted as hex digits and hyphens, so it needs no quote doubling.
-        Return Await PupilLookupAsync($"{ TableName }.ZendevioContactID = '{ ZendevioContactID }'")
+        Return Await PupilLookupAsync($"ZendevioContactID = '{ ZendevioContactID }'")
 
     End Function
 
@@ -24,21 +24,21 @@ Partial Public Class PupilProxy
         Dim TableName As String = If(UseMasterDatabase, "tblPupilMaster", "tblPupil")
         ' Single quotes are doubled so the town stays inside the quoted literal, e.g. O'Neill
         ' becomes O''Neill.
-        Return Await PupilLookupAsync($"{ TableName }.Town = '{ Replace(Town, "'", "''") }'")
+        Return Await PupilLookupAsync($"Town = '{ Replace(Town, "'", "''") }'")
 
     End Function
 
     Public Async Function PupilLookupByEmailAsync(Email As String) As Task(Of ServerLKModelListReplyContext(Of LKPupilModel))
 
         Dim TableName As String = If(UseMasterDatabase, "tblPupilMaster", "tblPupil")
-        Return Await PupilLookupAsync($"{ TableName }.Email = '{ Replace(Email, "'", "''") }'")
+        Return Await PupilLookupAsync($"Email = '{ Replace(Email, "'", "''") }'")
 
     End Function
 
     Public Async Function PupilLookupByWorkEmailAsync(WorkEmail As String) As Task(Of ServerLKModelListReplyContext(Of LKPupilModel))
 
         Dim TableName As String = If(UseMasterDatabase, "tblPupilMaster", "tblPupil")
-        Return Await PupilLookupAsync($"{ TableName }.WorkEmail = '{ Replace(WorkEmail, "'", "''") }'")
+        Return Await PupilLookupAsync($"WorkEmail = '{ Replace(WorkEmail, "'", "''") }'")
 
     End Function
 
@@ -60,9 +60,9 @@ Partial Public Class PupilProxy
     Public Async Function PupilLookupByIndividualContactNameFirstNameLastNameEmailFinanceEmailAsync(Individual As Boolean, ContactName As String, FirstName As String, LastName As String, Email As String, FinanceEmail As String) As Task(Of ServerLKModelListReplyContext(Of LKPupilModel))
 
         Dim TableName As String = If(UseMasterDatabase, "tblPupilMaster", "tblPupil")
-        ' All six conditions must match exactly. Individual is written as True or False, and
-        ' an empty argument matches only an empty column value.
-        Return Await PupilLookupAsync(($"{ TableName }.Individual = '{ Individual }' And { TableName }.ContactName = '{ Replace(ContactName, "'", "''") }' And { TableName }.FirstName = '{ Replace(FirstName, "'", "''") }' And { TableName }.LastName = '{ Replace(LastName, "'", "''") }' And { TableName }.Email = '{ Replace(Email, "'", "''") }' And { TableName }.FinanceEmail = '{ Replace(FinanceEmail, "'", "''") }'"))
+        ' All six conditions must match exactly. Individual is stored as 0 or 1 and compared as a
+        ' number, and an empty argument matches only an empty column value.
+        Return Await PupilLookupAsync(($"Individual = { If(Individual, 1, 0) } And ContactName = '{ Replace(ContactName, "'", "''") }' And FirstName = '{ Replace(FirstName, "'", "''") }' And LastName = '{ Replace(LastName, "'", "''") }' And Email = '{ Replace(Email, "'", "''") }' And FinanceEmail = '{ Replace(FinanceEmail, "'", "''") }'"))
 
     End Function
 
