@@ -523,8 +523,8 @@ Partial Public Class UserProxy
             sSQL = $"{sSQL} where {sCleanUp}.RecordDeleted = 0 {sSortOrder}"
         Else
             ' The predicate is raw SQL wrapped in parentheses, so an Or inside it cannot get
-            ' past the RecordDeleted filter. Column names in it must carry the same table
-            ' prefix as sCleanUp.
+            ' past the RecordDeleted filter. User-table column names in it must carry the same
+            ' table prefix as sCleanUp; contact columns from tblContact carry none.
             sSQL = $"{sSQL} where ({Predicate}) and {sCleanUp}.RecordDeleted = 0 {sSortOrder}"
         End If
         Using oDBConn As New DatabaseConnection
@@ -593,21 +593,21 @@ Partial Public Class UserProxy
         Dim sCleanUp As String = If(Me.UseMasterDatabase, "tblUserMaster", "tblUser")
         ' Doubling each single quote keeps text inside its SQL literal. For example, a'b
         ' becomes 'a''b'.
-        oSR = Await UserLookupAsync($"{sCleanUp}.ContactName = '{Replace(ContactName, "'", "''")}' And {sCleanUp}.ContactID = '{ContactID}'")
+        oSR = Await UserLookupAsync($"ContactName = '{Replace(ContactName, "'", "''")}' And ContactID = '{ContactID}'")
         Return oSR
     End Function
 
     Public Async Function UserLookupByLastNameContactIDAsync(ByVal LastName As String, ByVal ContactID As Guid) As System.Threading.Tasks.Task(Of ServerLKModelListReplyContext(Of LKUserModel))
         Dim oSR As ServerLKModelListReplyContext(Of LKUserModel)
         Dim sCleanUp As String = If(Me.UseMasterDatabase, "tblUserMaster", "tblUser")
-        oSR = Await UserLookupAsync($"{sCleanUp}.LastName = '{Replace(LastName, "'", "''")}' And {sCleanUp}.ContactID = '{ContactID}'")
+        oSR = Await UserLookupAsync($"LastName = '{Replace(LastName, "'", "''")}' And ContactID = '{ContactID}'")
         Return oSR
     End Function
 
     Public Async Function UserLookupByPostCodeAsync(ByVal PostCode As String) As System.Threading.Tasks.Task(Of ServerLKModelListReplyContext(Of LKUserModel))
         Dim oSR As ServerLKModelListReplyContext(Of LKUserModel)
         Dim sCleanUp As String = If(Me.UseMasterDatabase, "tblUserMaster", "tblUser")
-        oSR = Await UserLookupAsync($"{sCleanUp}.PostCode = '{Replace(PostCode, "'", "''")}'")
+        oSR = Await UserLookupAsync($"PostCode = '{Replace(PostCode, "'", "''")}'")
         Return oSR
     End Function
 
@@ -615,37 +615,36 @@ Partial Public Class UserProxy
         Dim oSR As ServerLKModelListReplyContext(Of LKUserModel)
         Dim sCleanUp As String = If(Me.UseMasterDatabase, "tblUserMaster", "tblUser")
         ' A ZendevioContactID Guid is compared as text in the same way.
-        oSR = Await UserLookupAsync($"{sCleanUp}.ZendevioContactID = '{ZendevioContactID}'")
+        oSR = Await UserLookupAsync($"ZendevioContactID = '{ZendevioContactID}'")
         Return oSR
     End Function
 
     Public Async Function UserLookupByTownAsync(ByVal Town As String) As System.Threading.Tasks.Task(Of ServerLKModelListReplyContext(Of LKUserModel))
         Dim oSR As ServerLKModelListReplyContext(Of LKUserModel)
         Dim sCleanUp As String = If(Me.UseMasterDatabase, "tblUserMaster", "tblUser")
-        oSR = Await UserLookupAsync($"{sCleanUp}.Town = '{Replace(Town, "'", "''")}'")
+        oSR = Await UserLookupAsync($"Town = '{Replace(Town, "'", "''")}'")
         Return oSR
     End Function
 
     Public Async Function UserLookupByEmailAsync(ByVal Email As String) As System.Threading.Tasks.Task(Of ServerLKModelListReplyContext(Of LKUserModel))
         Dim oSR As ServerLKModelListReplyContext(Of LKUserModel)
         Dim sCleanUp As String = If(Me.UseMasterDatabase, "tblUserMaster", "tblUser")
-        oSR = Await UserLookupAsync($"{sCleanUp}.Email = '{Replace(Email, "'", "''")}'")
+        oSR = Await UserLookupAsync($"Email = '{Replace(Email, "'", "''")}'")
         Return oSR
     End Function
 
     Public Async Function UserLookupByWorkEmailAsync(ByVal WorkEmail As String) As System.Threading.Tasks.Task(Of ServerLKModelListReplyContext(Of LKUserModel))
         Dim oSR As ServerLKModelListReplyContext(Of LKUserModel)
         Dim sCleanUp As String = If(Me.UseMasterDatabase, "tblUserMaster", "tblUser")
-        oSR = Await UserLookupAsync($"{sCleanUp}.WorkEmail = '{Replace(WorkEmail, "'", "''")}'")
+        oSR = Await UserLookupAsync($"WorkEmail = '{Replace(WorkEmail, "'", "''")}'")
         Return oSR
     End Function
 
     Public Async Function UserLookupByIndividualContactNameFirstNameLastNameEmailFinanceEmailAsync(ByVal Individual As Boolean, ByVal ContactName As String, ByVal FirstName As String, ByVal LastName As String, ByVal Email As String, ByVal FinanceEmail As String) As System.Threading.Tasks.Task(Of ServerLKModelListReplyContext(Of LKUserModel))
         Dim oSR As ServerLKModelListReplyContext(Of LKUserModel)
         Dim sCleanUp As String = If(Me.UseMasterDatabase, "tblUserMaster", "tblUser")
-        ' Individual is a Boolean interpolated into the string, so the literal compared is
-        ' 'True' or 'False'.
-        oSR = Await UserLookupAsync($"{sCleanUp}.Individual = '{Individual}' And {sCleanUp}.ContactName = '{Replace(ContactName, "'", "''")}' And {sCleanUp}.FirstName = '{Replace(FirstName, "'", "''")}' And {sCleanUp}.LastName = '{Replace(LastName, "'", "''")}' And {sCleanUp}.Email = '{Replace(Email, "'", "''")}' And {sCleanUp}.FinanceEmail = '{Replace(FinanceEmail, "'", "''")}'")
+        ' Individual is stored as 0 or 1, so it is compared as a number.
+        oSR = Await UserLookupAsync($"Individual = {If(Individual, 1, 0)} And ContactName = '{Replace(ContactName, "'", "''")}' And FirstName = '{Replace(FirstName, "'", "''")}' And LastName = '{Replace(LastName, "'", "''")}' And Email = '{Replace(Email, "'", "''")}' And FinanceEmail = '{Replace(FinanceEmail, "'", "''")}'")
         Return oSR
     End Function
 
