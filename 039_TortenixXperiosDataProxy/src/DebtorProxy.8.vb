@@ -33,7 +33,7 @@ Partial Public Class DebtorProxy
 
 		' Quotes are doubled so a name like O'Neil stays inside the literal; Nothing becomes an
 		' empty string and matches only empty names.
-		Return Await DebtorLookupAsync($"{TableName}.ContactName = '{If(ContactName, "").Replace("'", "''")}' And {TableName}.ContactID = '{ContactID}'")
+		Return Await DebtorLookupAsync($"ContactName = '{If(ContactName, "").Replace("'", "''")}' And ContactID = '{ContactID}'")
 
 	End Function
 
@@ -41,7 +41,7 @@ Partial Public Class DebtorProxy
 
 		Dim TableName As String = If(UseMasterDatabase, "tblDebtorMaster", "tblDebtor")
 
-		Return Await DebtorLookupAsync($"{TableName}.LastName = '{If(LastName, "").Replace("'", "''")}' And {TableName}.ContactID = '{ContactID}'")
+		Return Await DebtorLookupAsync($"LastName = '{If(LastName, "").Replace("'", "''")}' And ContactID = '{ContactID}'")
 
 	End Function
 
@@ -49,7 +49,7 @@ Partial Public Class DebtorProxy
 
 		Dim TableName As String = If(UseMasterDatabase, "tblDebtorMaster", "tblDebtor")
 
-		Return Await DebtorLookupAsync($"{TableName}.PostCode = '{If(PostCode, "").Replace("'", "''")}'")
+		Return Await DebtorLookupAsync($"PostCode = '{If(PostCode, "").Replace("'", "''")}'")
 
 	End Function
 
