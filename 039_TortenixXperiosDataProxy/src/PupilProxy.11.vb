@@ -44,14 +44,14 @@ Partial Public Class PupilProxy
         Dim PupilTable As String = If(UseMasterDatabase, "tblPupilMaster", "tblPupil")
         ' Single quotes in the name are doubled so a value like O'Brien stays inside the quoted
         ' literal instead of ending it early.
-        Dim sfilter As String = String.Format(PupilTable & ".ContactName = '{0}' And " & PupilTable & ".ContactID = '{1}'", Replace(ContactName, "'", "''"), ContactID)
+        Dim sfilter As String = String.Format("ContactName = '{0}' And ContactID = '{1}'", Replace(ContactName, "'", "''"), ContactID)
         Dim Result = Await PupilLookupAsync(sfilter)
         Return Result
     End Function
 
     Public Async Function PupilLookupByLastNameContactIDAsync(LastName As String, ContactID As Guid) As Task(Of Core.ServerLKModelListReplyContext(Of Models.LKPupilModel))
         Dim PupilTable As String = If(UseMasterDatabase, "tblPupilMaster", "tblPupil")
-        Dim sfilter As String = String.Format(PupilTable & ".LastName = '{0}' And " & PupilTable & ".ContactID = '{1}'", Replace(LastName, "'", "''"), ContactID)
+        Dim sfilter As String = String.Format("LastName = '{0}' And ContactID = '{1}'", Replace(LastName, "'", "''"), ContactID)
         Dim Result = Await PupilLookupAsync(sfilter)
         Return Result
     End Function
@@ -59,7 +59,7 @@ Partial Public Class PupilProxy
 
     Public Async Function PupilLookupByPostCodeAsync(PostCode As String) As Task(Of Core.ServerLKModelListReplyContext(Of Models.LKPupilModel))
         Dim PupilTable As String = If(UseMasterDatabase, "tblPupilMaster", "tblPupil")
-        Dim sfilter As String = String.Format(PupilTable & ".PostCode = '{0}'", Replace(PostCode, "'", "''"))
+        Dim sfilter As String = String.Format("PostCode = '{0}'", Replace(PostCode, "'", "''"))
         Dim Result = Await PupilLookupAsync(sfilter)
         Return Result
     End Function
