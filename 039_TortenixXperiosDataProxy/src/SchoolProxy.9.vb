@@ -37,18 +37,18 @@ Partial Public Class SchoolProxy
   Public Async Function SchoolLookupByContactNameContactIDAsync(ContactName As String, ContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKSchoolModel))
     Dim Table As String = If(UseMasterDatabase, "tblSchoolMaster", "tblSchool")
     ' Both conditions must match: the escaped name and the contact Guid on the same row.
-    Return Await SchoolLookupAsync(String.Format(Table & ".ContactName = '{0}' And " & Table & ".ContactID = '{1}'", Replace(ContactName, "'", "''"), ContactID))
+    Return Await SchoolLookupAsync(String.Format("ContactName = '{0}' And ContactID = '{1}'", Replace(ContactName, "'", "''"), ContactID))
   End Function
 
   Public Async Function SchoolLookupByLastNameContactIDAsync(LastName As String, ContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKSchoolModel))
     Dim Table As String = If(UseMasterDatabase, "tblSchoolMaster", "tblSchool")
-    Return Await SchoolLookupAsync(String.Format(Table & ".LastName = '{0}' And " & Table & ".ContactID = '{1}'", Replace(LastName, "'", "''"), ContactID))
+    Return Await SchoolLookupAsync(String.Format("LastName = '{0}' And ContactID = '{1}'", Replace(LastName, "'", "''"), ContactID))
   End Function
 
 
   Public Async Function SchoolLookupByPostCodeAsync(PostCode As String) As Task(Of ServerLKModelListReplyContext(Of LKSchoolModel))
     Dim Table As String = If(UseMasterDatabase, "tblSchoolMaster", "tblSchool")
-    Return Await SchoolLookupAsync(String.Format(Table & ".PostCode = '{0}'", Replace(PostCode, "'", "''")))
+    Return Await SchoolLookupAsync(String.Format("PostCode = '{0}'", Replace(PostCode, "'", "''")))
   End Function
 
 #End Region
