@@ -721,8 +721,8 @@ Public Class CentreProxy
 
     Public Async Function CentreLookupByIndividualContactNameFirstNameLastNameEmailFinanceEmailAsync(Individual As Boolean, ContactName As String, FirstName As String, LastName As String, Email As String, FinanceEmail As String) As Task(Of ServerLKModelListReplyContext(Of LKCentreModel))
         Dim tableName As String = If(UseMasterDatabase, "tblCentreMaster", "tblCentre")
-        ' Individual is formatted as Boolean text, "True" or "False", inside the quotes.
-        Dim Predicate As String = String.Format($"Individual = '{{0}}' And ContactName = '{{1}}' And FirstName = '{{2}}' And LastName = '{{3}}' And Email = '{{4}}' And FinanceEmail = '{{5}}'", Individual, EscapeSQLiteText(ContactName), EscapeSQLiteText(FirstName), EscapeSQLiteText(LastName), EscapeSQLiteText(Email), EscapeSQLiteText(FinanceEmail))
+        ' Individual is stored as 0 or 1, so it is compared as a number.
+        Dim Predicate As String = String.Format($"Individual = {{0}} And ContactName = '{{1}}' And FirstName = '{{2}}' And LastName = '{{3}}' And Email = '{{4}}' And FinanceEmail = '{{5}}'", If(Individual, 1, 0), EscapeSQLiteText(ContactName), EscapeSQLiteText(FirstName), EscapeSQLiteText(LastName), EscapeSQLiteText(Email), EscapeSQLiteText(FinanceEmail))
         Return Await CentreLookupAsync(Predicate)
     End Function
 
