@@ -40,7 +40,7 @@ Partial Public Class ContactProxy
 		else
 			atablename = "tblContact"
 		end if
-		return await ContactLookupAsync(string.Format(atablename & ".Individual = '{0}' And " & atablename & ".ContactName = '{1}' And " & atablename & ".FirstName = '{2}' And " & atablename & ".LastName = '{3}' And " & atablename & ".Email = '{4}' And " & atablename & ".FinanceEmail = '{5}'", Individual, Replace(ContactName, "'", "''"), Replace(FirstName, "'", "''"), Replace(LastName, "'", "''"), Replace(Email, "'", "''"), Replace(FinanceEmail, "'", "''")))
+		return await ContactLookupAsync(string.Format(atablename & ".Individual = {0} And " & atablename & ".ContactName = '{1}' And " & atablename & ".FirstName = '{2}' And " & atablename & ".LastName = '{3}' And " & atablename & ".Email = '{4}' And " & atablename & ".FinanceEmail = '{5}'", If(Individual, 1, 0), Replace(ContactName, "'", "''"), Replace(FirstName, "'", "''"), Replace(LastName, "'", "''"), Replace(Email, "'", "''"), Replace(FinanceEmail, "'", "''")))
 	End Function
 	'--------------------------------------------------------------------------------------------------------------------
 	Public async Function MergeMatchingContactsAsync(PrimaryContactID as Guid) as task(of serverobjectlistreplycontext(of Guid))
