@@ -222,7 +222,7 @@ Public Class ResourceProxy
     ''' ResourceLookupAsync applies only if an override returns "".
     ''' </summary>
     Protected Overrides Function GetLookupListSortOrder() As String
-        Return "order by tblResource.RefID"
+        Return If(UseMasterDatabase, "order by tblResourceMaster.RefID", "order by tblResource.RefID")
     End Function
 
 #End Region
@@ -731,7 +731,7 @@ Public Class ResourceProxy
     ''' </summary>
     Public Async Function ResourceLookupExistingRefIDAsync(RefID As String) As Task(Of ServerReplyContext)
         Dim rc As New ServerReplyContext
-        Dim SQL As String = "Select RefID from tblResource where RefID = @RefID COLLATE NOCASE and RecordDeleted=0"
+        Dim SQL As String = "Select RefID from " & If(UseMasterDatabase, "tblResourceMaster", "tblResource") & " where RefID = @RefID COLLATE NOCASE and RecordDeleted=0"
 
         Using cn As New DatabaseConnection
             Using cmd As New SqliteCommand(SQL, cn.Connection)
