@@ -150,6 +150,7 @@ Partial Public Class ReportTechniqueCategoryProxy
                         reply.Success = False
                         reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                         reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(findSqlCMD)
+                        tran.Rollback()
                         Return reply
                     End Try
 
@@ -180,6 +181,7 @@ Partial Public Class ReportTechniqueCategoryProxy
                             reply.Success = False
                             reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                             reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(UpdateSqlCommand)
+                            tran.Rollback()
                             Return reply
                         End Try
                     Else
@@ -204,6 +206,7 @@ Partial Public Class ReportTechniqueCategoryProxy
                             reply.Success = False
                             reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                             reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertSQLCmd)
+                            tran.Rollback()
                             Return reply
                         End Try
                     End If
@@ -213,6 +216,7 @@ Partial Public Class ReportTechniqueCategoryProxy
                 reply.Success = False
                 reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 reply.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
+                tran.Rollback()
                 Return reply
             End Try
             tran.Commit()
