@@ -205,6 +205,10 @@ Public Class TableColumnEnumValuesProxy
 					_rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 					_rc.ErrorContext.AdditionalInformation = "Connection String : " & _lcDB.Connection.ConnectionString
 					Return _rc
+				Finally
+					_readTskCheckExists.Dispose()
+					_udtTsk.Dispose()
+					_instTsk.Dispose()
 				End Try
 				dbtrx.Commit()
 			End Using
