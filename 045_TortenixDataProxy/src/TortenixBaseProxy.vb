@@ -14,9 +14,11 @@ Public Class TortenixBaseProxy
     Inherits Tortenix.Core.BaseProxy
 
     ''' <summary>
-    ''' Shared across every proxy instance in the process, and read and written without locking.
+    ''' Shared across every proxy instance in the process; GetToSyncAsync changes it under
+    ''' SyncConnectionsLock.
     ''' </summary>
     Public Shared Property CurrentSyncConnections As Integer = 0
+    Private Shared ReadOnly SyncConnectionsLock As New Object()
 
     ' This class was deginged to exlude Base Proxy from the Tortenix Core Project. This provides Tortenix connection information such as a server endpoint
     'and provide some much needed data services
@@ -116,19 +118,27 @@ Public Class TortenixBaseProxy
         ' Polls every 4 seconds, with no time limit, until the shared count drops to 8 or fewer,
         ' so up to 9 syncs run at once. Every path after the increment must decrement, or later
         ' syncs wait forever.
-        While CurrentSyncConnections > 8
+        Dim entered As Boolean = False
+        While Not entered
+            SyncLock SyncConnectionsLock
+                If CurrentSyncConnections <= 8 Then
+                    CurrentSyncConnections += 1
+                    entered = True
+                End If
+            End SyncLock
             ' If too many connections attempt a wait to ease server pressure
-            Await Task.Delay(4000)
+            If Not entered Then Await Task.Delay(4000)
         End While
 
         ' Decremented again on the no-connection return and after the loop; exceptions inside the
         ' loop are caught, so the final decrement is reached.
-        CurrentSyncConnections += 1
         Dim Reply As New Models.ServerLKModelListReplyContext(Of L)
         Dim Connection = Await CheckConnectionAsync()
         If Not Connection.Success Then
             Reply.SetNoConnection(ObjectName + "/" + "Get" + ObjectName, Connection)
-            CurrentSyncConnections -= 1
+            SyncLock SyncConnectionsLock
+                CurrentSyncConnections -= 1
+            End SyncLock
             Return Reply
         End If
         Dim URLAttributes As String
@@ -209,7 +219,9 @@ Public Class TortenixBaseProxy
             End Try
         Next
 
-        CurrentSyncConnections -= 1
+        SyncLock SyncConnectionsLock
+            CurrentSyncConnections -= 1
+        End SyncLock
         Return Reply
     End Function
 
