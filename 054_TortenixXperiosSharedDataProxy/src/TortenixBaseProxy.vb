@@ -44,6 +44,7 @@ Public Class TortenixBaseProxy
     End Sub
 
     Private Shared _CurrentSyncConnections As Integer = 0
+    Private Shared ReadOnly SyncConnectionsLock As New Object
     Public Shared Property CurrentSyncConnections As Integer
         Get
             Return _CurrentSyncConnections
@@ -153,18 +154,26 @@ Public Class TortenixBaseProxy
 
         ' Callers wait in 4-second steps while more than 8 sync calls are counted, so the
         ' ninth caller still passes the check.
-        While CurrentSyncConnections > 8
-            Await Task.Delay(4000)
+        Dim Entered As Boolean = False
+        While Not Entered
+            SyncLock SyncConnectionsLock
+                If CurrentSyncConnections <= 8 Then
+                    CurrentSyncConnections += 1
+                    Entered = True
+                End If
+            End SyncLock
+            If Not Entered Then Await Task.Delay(4000)
         End While
         ' Every path after this increment must decrement exactly once: the no-connection
         ' return and the end of the method both do.
-        CurrentSyncConnections += 1
 
         Dim ReplyContext As New ServerLKModelListReplyContext(Of L)
         Dim ConnCheck = Await CheckConnectionAsync()
         If Not ConnCheck.Success Then
             ReplyContext.SetNoConnection($"{ObjectName}/Get{ObjectName}", ConnCheck)
-            CurrentSyncConnections -= 1
+            SyncLock SyncConnectionsLock
+                CurrentSyncConnections -= 1
+            End SyncLock
             Return ReplyContext
         End If
 
@@ -236,7 +245,9 @@ Public Class TortenixBaseProxy
 
         Next
 
-        CurrentSyncConnections -= 1
+        SyncLock SyncConnectionsLock
+            CurrentSyncConnections -= 1
+        End SyncLock
         Return ReplyContext
     End Function
 
