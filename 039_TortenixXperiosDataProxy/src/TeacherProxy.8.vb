@@ -5,22 +5,22 @@ Partial Public Class TeacherProxy
 
     Public Async Function TeacherLookupByContactNameContactIDAsync(ContactName As String, ContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of Models.LKTeacherModel))
         Dim SQLSelect As String = If(Me.UseMasterDatabase, "tblTeacherMaster", "tblTeacher")
-        Return Await Me.TeacherLookupAsync(String.Format(SQLSelect & ".ContactName = '{0}' And " & SQLSelect & ".ContactID = '{1}'", Replace(ContactName, "'", "''"), ContactID))
+        Return Await Me.TeacherLookupAsync(String.Format("ContactName = '{0}' And ContactID = '{1}'", Replace(ContactName, "'", "''"), ContactID))
     End Function
 
     Public Async Function TeacherLookupByLastNameContactIDAsync(LastName As String, ContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of Models.LKTeacherModel))
         Dim SQLSelect As String = If(Me.UseMasterDatabase, "tblTeacherMaster", "tblTeacher")
-        Return Await Me.TeacherLookupAsync(String.Format(SQLSelect & ".LastName = '{0}' And " & SQLSelect & ".ContactID = '{1}'", Replace(LastName, "'", "''"), ContactID))
+        Return Await Me.TeacherLookupAsync(String.Format("LastName = '{0}' And ContactID = '{1}'", Replace(LastName, "'", "''"), ContactID))
     End Function
 
     Public Async Function TeacherLookupByPostCodeAsync(PostCode As String) As Task(Of ServerLKModelListReplyContext(Of Models.LKTeacherModel))
         Dim SQLSelect As String = If(Me.UseMasterDatabase, "tblTeacherMaster", "tblTeacher")
-        Return Await Me.TeacherLookupAsync(String.Format(SQLSelect & ".PostCode = '{0}'", Replace(PostCode, "'", "''")))
+        Return Await Me.TeacherLookupAsync(String.Format("PostCode = '{0}'", Replace(PostCode, "'", "''")))
     End Function
 
     Public Async Function TeacherLookupByZendevioContactIDAsync(ZendevioContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of Models.LKTeacherModel))
         Dim SQLSelect As String = If(Me.UseMasterDatabase, "tblTeacherMaster", "tblTeacher")
-        Return Await Me.TeacherLookupAsync(String.Format(SQLSelect & ".ZendevioContactID = '{0}'", ZendevioContactID))
+        Return Await Me.TeacherLookupAsync(String.Format("ZendevioContactID = '{0}'", ZendevioContactID))
     End Function
 
 
@@ -31,11 +31,11 @@ Partial Public Class TeacherProxy
 
     Public Async Function TeacherLookupByTownAsync(Town As String) As Task(Of ServerLKModelListReplyContext(Of Models.LKTeacherModel))
         Dim SQLSelect As String = If(Me.UseMasterDatabase, "tblTeacherMaster", "tblTeacher")
-        Return Await Me.TeacherLookupAsync(String.Format(SQLSelect & ".Town = '{0}'", Replace(Town, "'", "''")))
+        Return Await Me.TeacherLookupAsync(String.Format("Town = '{0}'", Replace(Town, "'", "''")))
     End Function
 
     Public Async Function TeacherLookupByEmailAsync(Email As String) As Task(Of ServerLKModelListReplyContext(Of Models.LKTeacherModel))
         Dim SQLSelect As String = If(Me.UseMasterDatabase, "tblTeacherMaster", "tblTeacher")
-        Return Await Me.TeacherLookupAsync(String.Format(SQLSelect & ".Email = '{0}'", Replace(Email, "'", "''")))
+        Return Await Me.TeacherLookupAsync(String.Format("Email = '{0}'", Replace(Email, "'", "''")))
     End Function
 End Class
