@@ -163,6 +163,7 @@ Public Class PayScaleProxy
                                 ReplyContext.Success = False
                                 ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 ReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(CheckCmd)
+                                Transaction.Rollback()
                                 Return ReplyContext
                             End Try
 
@@ -195,6 +196,7 @@ Public Class PayScaleProxy
                                     ReplyContext.Success = False
                                     ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                     ReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(UpdateCmd)
+                                    Transaction.Rollback()
                                     Return ReplyContext
                                 End Try
 
@@ -222,6 +224,7 @@ Public Class PayScaleProxy
                                 ReplyContext.Success = False
                                 ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 ReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCmd)
+                                Transaction.Rollback()
                                 Return ReplyContext
                             End Try
                         Next
