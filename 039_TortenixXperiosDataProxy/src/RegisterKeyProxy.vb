@@ -187,6 +187,7 @@ Public Class RegisterKeyProxy
                                     returnReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(selectCommand)
                                     ' Returns before the commit, so rows written earlier in
                                     ' this call are not committed.
+                                    transaction.Rollback()
                                     Return returnReply
                                 End Try
 
@@ -230,6 +231,7 @@ Public Class RegisterKeyProxy
                                         returnReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(updateCommand)
                                         ' As with a failed select, this returns before the
                                         ' commit.
+                                        transaction.Rollback()
                                         Return returnReply
                                     End Try
                                 Else
@@ -266,6 +268,7 @@ Public Class RegisterKeyProxy
                                         returnReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCommand)
                                         ' Returns before the commit, so rows written earlier in
                                         ' this call are rolled back.
+                                        transaction.Rollback()
                                         Return returnReply
                                     End Try
 
@@ -275,6 +278,7 @@ Public Class RegisterKeyProxy
                             returnReply.Success = False
                             returnReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                             returnReply.ErrorContext.AdditionalInformation = "Connection String : " & Connection.Connection.ConnectionString
+                            transaction.Rollback()
                             Return returnReply
                         End Try
 
