@@ -175,6 +175,7 @@ Public Class QueryProxy
                                 result.Success = False
                                 result.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                 result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(selectCmd)
+                                tr.Rollback()
                                 Return result
                             End Try
                             If RecordExists Then
@@ -209,6 +210,7 @@ Public Class QueryProxy
                                     result.Success = False
                                     result.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                     result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(updateCmd)
+                                    tr.Rollback()
                                     Return result
                                 End Try
                             Else
@@ -237,6 +239,7 @@ Public Class QueryProxy
                                     result.Success = False
                                     result.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                     result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCmd)
+                                    tr.Rollback()
                                     Return result
                                 End Try
                             End If
