@@ -104,4 +104,60 @@ Public Class XperiosProxyTests
         Await LocalDatabase.CloseConnections()
     End Function
 
+    <Fact>
+    Public Async Function AFailedBatchLeavesTheCacheReadyForTheNextOne() As Task
+        Await OpenCacheAsync(200104)
+        Using Proxy As New LeaveTypeProxy(False)
+            Assert.True(Proxy.ValidateLocalTable().Success)
+            Dim Refused As New LeaveTypeModel With {.LeaveTypeDsc = Nothing}
+            Assert.False((Await Proxy.UpdateLeaveTypeListToSyncAsync(True, New List(Of LeaveTypeModel) From {Refused})).Success)
+
+            ' The same pooled connection serves the next batch, so the failed one must not be left
+            ' open on it.
+            Dim Sick As New LeaveTypeModel With {.LeaveTypeDsc = "Sick leave"}
+            Dim Stored = Await Proxy.UpdateLeaveTypeListToSyncAsync(True, New List(Of LeaveTypeModel) From {Sick})
+            Assert.True(Stored.Success, Stored.ErrorContext?.Message)
+            Using Db As New DatabaseConnection
+                Using Cmd As New Microsoft.Data.Sqlite.SqliteCommand("Select count(*) from tblLeaveType", Db.Connection)
+                    Assert.Equal(1L, CLng(Cmd.ExecuteScalar()))
+                End Using
+            End Using
+        End Using
+        Await LocalDatabase.CloseConnections()
+    End Function
+
+    <Fact>
+    Public Async Function TheIssueListNamesThePersonItIsAllocatedTo() As Task
+        Await OpenCacheAsync(200105)
+        Dim Severity As New IssueSeverityModel With {.IssueSeverity = Guid.NewGuid, .IssueSeverityDsc = "High"}
+        Dim Area As New IssueAreaModel With {.IssueAreaDsc = "Invoicing"}
+        Dim Allocated As New ContactModel With {.ContactName = "Jane Smith", .FirstName = "Jane", .LastName = "Smith", .Individual = True}
+        Using Proxy As New IssueSeverityProxy(False)
+            Assert.True(Proxy.ValidateLocalTable().Success)
+            Assert.True((Await Proxy.UpdateIssueSeverityListToSyncAsync(True, New List(Of IssueSeverityModel) From {Severity})).Success)
+        End Using
+        Using Proxy As New IssueAreaProxy(False)
+            Assert.True(Proxy.ValidateLocalTable().Success)
+            Assert.True((Await Proxy.UpdateIssueAreaListToSyncAsync(True, New List(Of IssueAreaModel) From {Area})).Success)
+        End Using
+        Assert.True(New IssueClassificationProxy(False).ValidateLocalTable().Success)
+        Assert.True(New IssueTeamProxy(False).ValidateLocalTable().Success)
+        Using Proxy As New ContactProxy(False)
+            Assert.True(Proxy.ValidateLocalTable().Success)
+            Assert.True((Await Proxy.UpdateContactListToSyncAsync(True, New List(Of ContactModel) From {Allocated})).Success)
+        End Using
+        Using Proxy As New IssueProxy(False)
+            Assert.True(Proxy.ValidateLocalTable().Success)
+            Dim Issue As New IssueModel With {.IssueSummary = "Invoice total wrong", .IssueSeverity = Severity.IssueSeverity,
+                .IssueArea = Area.IssueArea, .AllocatedToContactID = Allocated.ContactID}
+            Dim Stored = Await Proxy.UpdateIssueListToSyncAsync(True, New List(Of IssueModel) From {Issue})
+            Assert.True(Stored.Success, Stored.ErrorContext?.Message)
+
+            Dim Lookup = Await Proxy.IssueLookupAsync("")
+            Assert.True(Lookup.Success, Lookup.ErrorContext?.Message)
+            Assert.Equal("Jane Smith", Lookup.ModelList.Single.AllocatedToName)
+        End Using
+        Await LocalDatabase.CloseConnections()
+    End Function
+
 End Class
