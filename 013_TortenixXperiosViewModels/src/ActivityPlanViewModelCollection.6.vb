@@ -173,10 +173,7 @@ Partial Public Class ActivityPlanViewModelCollection
                     Try
                         Dim retPlans = Await activityPlanYearProxy.ActivityPlanYearLookupByActivityPlanAsync(CurrentListViewModel.ActivityPlan)
                         If Not (retPlans.Success) Then
-                            ' DirectCast only succeeds if the object from ToServerReplyContext
-                            ' is a CommandReplyContext. Any other type throws
-                            ' InvalidCastException.
-                            Return DirectCast(CObj(retPlans.ToServerReplyContext), CommandReplyContext)
+                            Return retPlans.ToCommandReplyContext
                         End If
 
                         ' Years the lookup returns that VmList already holds are skipped, so
@@ -448,7 +445,7 @@ Partial Public Class ActivityPlanViewModelCollection
                                 Using activityPlanYearProxy As New ActivityPlanYearProxy
                                     Dim retPlans = Await activityPlanYearProxy.ActivityPlanYearLookupByActivityPlanAsync(CurrentListViewModel.ActivityPlan)
                                     If Not (retPlans.Success) Then
-                                        Return DirectCast(CObj(retPlans.ToServerReplyContext), CommandReplyContext)
+                                        Return retPlans.ToCommandReplyContext
                                     End If
 
                                     For Each plan In retPlans.ModelList
