@@ -80,7 +80,7 @@ Partial Public Class DLAdjustmentViewModel
                 ' saved, and the screen stays open.
                 If Not lServerReply.Success Then
                     DisplayErrorMessage("process Card Schedule Change", lServerReply.ErrorContext, Nothing)
-                    Return DirectCast(lServerReply.ToServerReplyContext(), CommandReplyContext)
+                    Return lServerReply.ToCommandReplyContext
                 End If
 
             End If
