@@ -445,7 +445,7 @@ Public Class ActivityRateProxy
 
   Public Async Function ActivityRateLookupItemAsync(ByVal ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKActivityRateModel))
     Dim tblCheck As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-    If tblCheck.Success = False Then Return CType(tblCheck.ToServerReplyContext, ServerLKModelReplyContext(Of LKActivityRateModel))
+    If tblCheck.Success = False Then Return New ServerLKModelReplyContext(Of LKActivityRateModel) With {.Success = False, .ErrorContext = tblCheck.ErrorContext}
     Dim local_tPrefix As String = "tblActivityRate"
     If UseMasterDatabase = True Then local_tPrefix += "Master"
     Dim myReply As New ServerLKModelReplyContext(Of LKActivityRateModel)
