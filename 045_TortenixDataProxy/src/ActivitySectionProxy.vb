@@ -410,7 +410,7 @@ Public Class ActivitySectionProxy
     End Function
     Public Async Function ActivitySectionLookupItemAsync(ByVal ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKActivitySectionModel))
         Dim LocalTableExists As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If LocalTableExists.Success = False Then Return CType(LocalTableExists.ToServerReplyContext, ServerLKModelReplyContext(Of LKActivitySectionModel))
+        If LocalTableExists.Success = False Then Return New ServerLKModelReplyContext(Of LKActivitySectionModel) With {.Success = False, .ErrorContext = LocalTableExists.ErrorContext}
         Dim TableName As String = "tblActivitySection"
         If UseMasterDatabase Then TableName = TableName & "Master"
         Dim Reply As New ServerLKModelReplyContext(Of LKActivitySectionModel)
