@@ -93,7 +93,7 @@ Partial Public Class CardScheduleLineProxy
 	Public Async Function CardScheduleLineLookupItemAsync(ByVal ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKCardScheduleLineModel))
 
 		Dim ObjectAccessResult = ValidateLocalTable(UseMasterDatabase)
-		If Not ObjectAccessResult.Success Then Return CType(ObjectAccessResult.ToServerReplyContext(), ServerLKModelReplyContext(Of LKCardScheduleLineModel))
+		If Not ObjectAccessResult.Success Then Return New ServerLKModelReplyContext(Of LKCardScheduleLineModel) With {.Success = False, .ErrorContext = ObjectAccessResult.ErrorContext}
 
 		Dim syncCardScheduleLine As String = "tblCardScheduleLine"
 		If UseMasterDatabase Then syncCardScheduleLine &= "Master"
