@@ -277,7 +277,7 @@ left join tblPersona on tblPersona.Persona=tblContactAssociation.Persona", UseMa
 
         Dim rSuccess As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If rSuccess.Success = False Then
-            Return CType(rSuccess.ToServerReplyContext, ServerLKModelReplyContext(Of LKContactAssociationModel))
+            Return New ServerLKModelReplyContext(Of LKContactAssociationModel) With {.Success = False, .ErrorContext = rSuccess.ErrorContext}
         End If
         Dim sLocalTableName As String = "tblContactAssociation"
         If UseMasterDatabase = True Then sLocalTableName &= "Master"
