@@ -498,7 +498,7 @@ Public Class ContactConsentProxy
   Public Async Function ContactConsentLookupItemAsync(ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKContactConsentModel))
     Dim TableValidated = ValidateLocalTable(UseMasterDatabase)
     If Not TableValidated.Success Then
-      Return DirectCast(CObj(TableValidated.ToServerReplyContext), ServerLKModelReplyContext(Of LKContactConsentModel))
+      Return New ServerLKModelReplyContext(Of LKContactConsentModel) With {.Success = False, .ErrorContext = TableValidated.ErrorContext}
     End If
     Dim TableName = "tblContactConsent"
     If UseMasterDatabase Then
