@@ -168,7 +168,7 @@ Partial Public Class DLInvoiceLineProxy
     '<c.text> 
     Dim Result As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
     If Not Result.Success Then
-      Return CType(CObj(Result.ToServerReplyContext), ServerLKModelReplyContext(Of LKDLInvoiceLineModel))
+      Return New ServerLKModelReplyContext(Of LKDLInvoiceLineModel) With {.Success = False, .ErrorContext = Result.ErrorContext}
     End If
 
     Dim TableName As String = "tblDLInvoiceLine"
