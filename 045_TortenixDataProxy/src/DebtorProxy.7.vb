@@ -109,7 +109,7 @@ Partial Public Class DebtorProxy
   Public Async Function DebtorLookupItemAsync(ByVal ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKDebtorModel))
     Dim srv As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
 
-    If Not srv.Success Then Return CType(srv.ToServerReplyContext, ServerLKModelReplyContext(Of LKDebtorModel))
+    If Not srv.Success Then Return New ServerLKModelReplyContext(Of LKDebtorModel) With {.Success = False, .ErrorContext = srv.ErrorContext}
 
     Dim TableName As String = "tblDebtor"
     If UseMasterDatabase Then TableName = TableName & "Master"
