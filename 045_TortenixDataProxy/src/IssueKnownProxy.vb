@@ -564,7 +564,7 @@ Public Class IssueKnownProxy
 				cmdSQL.Dispose()
 			End Try
 		Else
-			Return CType(replyValidate.ToServerReplyContext, ServerLKModelReplyContext(Of LKIssueKnownModel))
+			Return New ServerLKModelReplyContext(Of LKIssueKnownModel) With {.Success = False, .ErrorContext = replyValidate.ErrorContext}
 		End If
 
 	End Function
