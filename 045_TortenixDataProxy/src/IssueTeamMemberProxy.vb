@@ -401,7 +401,7 @@ Public Class IssueTeamMemberProxy
 
   Public Async Function IssueTeamMemberLookupItemAsync(ByVal ID As Guid,Optional ByVal UseMasterDatabase As Boolean = false) As Task(Of ServerLKModelReplyContext(Of LKIssueTeamMemberModel))
     Dim validateCn As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-    If Not validateCn.Success Then Return CType(validateCn.ToServerReplyContext, ServerLKModelReplyContext(Of LKIssueTeamMemberModel))
+    If Not validateCn.Success Then Return New ServerLKModelReplyContext(Of LKIssueTeamMemberModel) With {.Success = False, .ErrorContext = validateCn.ErrorContext}
 
     Dim tableName As String = "tblIssueTeamMember"
     If UseMasterDatabase Then
