@@ -411,7 +411,7 @@ Public Class ReportDisciplineProxy
     ''' </summary>
     Public Async Function ReportDisciplineLookupItemAsync(ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKReportDisciplineModel))
         Dim objLocalCheckCtx = ValidateLocalTable(UseMasterDatabase)
-        If objLocalCheckCtx.Success = False Then Return CType(objLocalCheckCtx.ToServerReplyContext, ServerLKModelReplyContext(Of LKReportDisciplineModel))
+        If objLocalCheckCtx.Success = False Then Return New ServerLKModelReplyContext(Of LKReportDisciplineModel) With {.Success = False, .ErrorContext = objLocalCheckCtx.ErrorContext}
         Dim tableName = "tblReportDiscipline"
         If UseMasterDatabase = True Then
             tableName &= "Master"
