@@ -559,7 +559,7 @@ Public Class ResourceGroupProxy
         Dim sTableName As String
 
         scResult = ValidateLocalTable(UseMasterDatabase)
-        If Not scResult.Success Then Return CType(scResult.ToServerReplyContext(), ServerLKModelReplyContext(Of LKResourceGroupModel))
+        If Not scResult.Success Then Return New ServerLKModelReplyContext(Of LKResourceGroupModel) With {.Success = False, .ErrorContext = scResult.ErrorContext}
 
         sTableName = "tblResourceGroup"
         If UseMasterDatabase Then sTableName += "Master"
