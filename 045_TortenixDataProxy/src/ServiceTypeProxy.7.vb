@@ -154,7 +154,7 @@ Partial Public Class ServiceTypeProxy
         Dim tmp As ServerObjectReplyContext(Of Boolean)
 
         tmp = ValidateLocalTable(UseMasterDatabase)
-        If tmp.Success = False Then Return DirectCast(tmp.ToServerReplyContext, ServerLKModelReplyContext(Of LKServiceTypeModel))
+        If tmp.Success = False Then Return New ServerLKModelReplyContext(Of LKServiceTypeModel) With {.Success = False, .ErrorContext = tmp.ErrorContext}
 
         Dim TableName As String
         TableName = "tblServiceType"
