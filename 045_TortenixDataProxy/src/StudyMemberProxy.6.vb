@@ -185,7 +185,7 @@ Partial Public Class StudyMemberProxy
             Return reply
         Else
             'Return error from table validation
-            Return CType(tableValidation.ToServerReplyContext, ServerLKModelReplyContext(Of LKStudyMemberModel))
+            Return New ServerLKModelReplyContext(Of LKStudyMemberModel) With {.Success = False, .ErrorContext = tableValidation.ErrorContext}
         End If
     End Function
 
