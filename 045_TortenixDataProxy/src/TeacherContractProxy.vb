@@ -441,7 +441,7 @@ Public Class TeacherContractProxy
     Public Async Function TeacherContractLookupItemAsync(ID As Guid,
                                                      Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKTeacherContractModel))
         Dim ROC As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If ROC.Success = False Then Return CType(ROC.ToServerReplyContext, ServerLKModelReplyContext(Of LKTeacherContractModel))
+        If ROC.Success = False Then Return New ServerLKModelReplyContext(Of LKTeacherContractModel) With {.Success = False, .ErrorContext = ROC.ErrorContext}
         Dim TableName As String = "tblTeacherContract"
         If UseMasterDatabase Then TableName &= "Master"
 
