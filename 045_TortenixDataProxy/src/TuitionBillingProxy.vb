@@ -631,7 +631,7 @@ left join tblActivityPlan on tblActivityPlan.ActivityPlan=tblTuitionBilling.Acti
                 End Try
             End Using
         Else
-            Return CType(validateReply.ToServerReplyContext, ServerLKModelReplyContext(Of LKTuitionBillingModel))
+            Return New ServerLKModelReplyContext(Of LKTuitionBillingModel) With {.Success = False, .ErrorContext = validateReply.ErrorContext}
         End If
         Return objReply
     End Function
