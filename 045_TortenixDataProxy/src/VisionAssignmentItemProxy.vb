@@ -530,7 +530,7 @@ Public Class VisionAssignmentItemProxy
 
     Public Async Function VisionAssignmentItemLookupItemAsync(ID As System.Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKVisionAssignmentItemModel))
         Dim reply = ValidateLocalTable(UseMasterDatabase)
-        If Not reply.Success Then Return CType(reply.ToServerReplyContext, ServerLKModelReplyContext(Of LKVisionAssignmentItemModel))
+        If Not reply.Success Then Return New ServerLKModelReplyContext(Of LKVisionAssignmentItemModel) With {.Success = False, .ErrorContext = reply.ErrorContext}
 
         Dim TableName = "tblVisionAssignmentItem"
         If UseMasterDatabase = True Then
