@@ -561,7 +561,7 @@ Public Class VisionWorkflowItemProxy
                 End Try
             End Using
         Else
-            Return CType(Sorc.ToServerReplyContext(), ServerLKModelReplyContext(Of LKVisionWorkflowItemModel))
+            Return New ServerLKModelReplyContext(Of LKVisionWorkflowItemModel) With {.Success = False, .ErrorContext = Sorc.ErrorContext}
         End If
 
     End Function
