@@ -179,7 +179,7 @@ Inherits TortenixBaseProxy
         Using dc As New DatabaseConnection()
             ' True asks Microsoft.Data.Sqlite for a deferred transaction, which takes its lock at
             ' the first statement rather than at begin.
-            Dim dbTrans As SqliteTransaction = dc.Connection.BeginTransaction(True)
+            Using dbTrans As SqliteTransaction = dc.Connection.BeginTransaction(True)
             ' The select, update and insert commands are built once and reused for every model.
             ' Only their parameters change between models.
             Using selDataCommand As New SqliteCommand("Select [AuditionApplicantItem] from " & localTable & " where AuditionApplicantItem = @AuditionApplicantItem", dc.Connection, dbTrans)
@@ -210,7 +210,6 @@ Inherits TortenixBaseProxy
                                     reply.Success = False
                                     reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                     reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(selDataCommand)
-                                    dbTrans.Rollback()
                                     Return reply
                                 End Try
                                 If AuditionApplicantItemModelExists Then
@@ -249,7 +248,6 @@ Inherits TortenixBaseProxy
                                         reply.Success = False
                                         reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                         reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(updateDataCommand)
-                                        dbTrans.Rollback()
                                         Return reply
                                     End Try
                                 Else
@@ -282,7 +280,6 @@ Inherits TortenixBaseProxy
                                         reply.Success = False
                                         reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                                         reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertDataCommand)
-                                        dbTrans.Rollback()
                                         Return reply
                                     End Try
                                 End If
@@ -291,12 +288,12 @@ Inherits TortenixBaseProxy
                             reply.Success = False
                             reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                             reply.ErrorContext.AdditionalInformation = "Connection String : " & dc.Connection.ConnectionString
-                            dbTrans.Rollback()
                             Return reply
                         End Try
                         dbTrans.Commit()
                     End Using
                 End Using
+            End Using
             End Using
         End Using
         Return reply

@@ -273,7 +273,7 @@ Public Class CentreProxy
 			' All three commands are created on this transaction. Microsoft.Data.Sqlite rejects a
 			' command that is not enlisted in the connection's open transaction. True requests a
 			' deferred transaction, so no lock is taken until the first read or write.
-			Dim tranasction As SqliteTransaction = DatabaseConnection.Connection.BeginTransaction(True)
+			Using tranasction As SqliteTransaction = DatabaseConnection.Connection.BeginTransaction(True)
 
 			Using checkID As SqliteCommand = New SqliteCommand("Select [CentreID] from " & tableName & " where CentreID = @CentreID", DatabaseConnection.Connection, tranasction)
 
@@ -319,7 +319,6 @@ Public Class CentreProxy
 									returnContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
 									returnContext.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(checkID)
 
-									tranasction.Rollback()
 									Return returnContext
 
 								End Try
@@ -359,7 +358,6 @@ Public Class CentreProxy
 										returnContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
 										returnContext.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(updateCommand)
 
-										tranasction.Rollback()
 										Return returnContext
 
 									End Try
@@ -389,7 +387,6 @@ Public Class CentreProxy
 										returnContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
 										returnContext.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(insertCommand)
 
-										tranasction.Rollback()
 										Return returnContext
 
 									End Try
@@ -401,7 +398,6 @@ Public Class CentreProxy
 							returnContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
 							returnContext.ErrorContext.AdditionalInformation = "Connection String : " & DatabaseConnection.Connection.ConnectionString
 
-							tranasction.Rollback()
 							Return returnContext
 
 						End Try
@@ -410,6 +406,7 @@ Public Class CentreProxy
 
 					End Using
 				End Using
+			End Using
 			End Using
 		End Using
 

@@ -117,7 +117,7 @@ Public Class IssueClassificationProxy
             TableName = TableName & "Master"
         End If
         Using c As New DatabaseConnection
-            Dim tran = c.Connection.BeginTransaction
+            Using tran = c.Connection.BeginTransaction
             Try
                 ' Keys are stored as Guid.ToString text, so every lookup and write must pass the
                 ' key in that same string form to match.
@@ -149,7 +149,6 @@ Public Class IssueClassificationProxy
                         ReturnObject.Success = False
                         ReturnObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                         ReturnObject.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLITEcmdCheckExists)
-                        tran.Rollback()
                         Return ReturnObject
                     End Try
                     If Found Then
@@ -170,7 +169,6 @@ Public Class IssueClassificationProxy
                             ReturnObject.Success = False
                             ReturnObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                             ReturnObject.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLITEcmdUpdate)
-                            tran.Rollback()
                             Return ReturnObject
                         End Try
                     Else
@@ -191,7 +189,6 @@ Public Class IssueClassificationProxy
                             ReturnObject.Success = False
                             ReturnObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                             ReturnObject.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLITEcmdInsert)
-                            tran.Rollback()
                             Return ReturnObject
                         End Try
 
@@ -201,10 +198,10 @@ Public Class IssueClassificationProxy
                 ReturnObject.Success = False
                 ReturnObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                 ReturnObject.ErrorContext.AdditionalInformation = "Connection String : " & c.Connection.ConnectionString
-                tran.Rollback()
                 Return ReturnObject
             End Try
             tran.Commit()
+            End Using
         End Using
         Return ReturnObject
     End Function

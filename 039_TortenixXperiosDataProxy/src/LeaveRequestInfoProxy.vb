@@ -139,7 +139,7 @@ Public Class LeaveRequestInfoProxy
         ' appended when UseMasterDatabase is set.
         If UseMasterDatabase Then ctableName = "tblLeaveRequestInfoMaster"
         Using ccn As New DatabaseConnection
-            Dim ctransaction = ccn.Connection.BeginTransaction(True)
+            Using ctransaction = ccn.Connection.BeginTransaction(True)
 
             ' The three commands are built once and reused for every model. Parameters are cleared
             ' before each use so values never carry over.
@@ -178,7 +178,6 @@ Public Class LeaveRequestInfoProxy
                                     ReturnObject.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cCreateNewCommand)
                                     ' A failed existence check stops the batch and returns the
                                     ' error with the command text.
-                                    ctransaction.Rollback()
                                     Return ReturnObject
                                 End Try
 
@@ -214,7 +213,6 @@ Public Class LeaveRequestInfoProxy
                                         ReturnObject.Success = False
                                         ReturnObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                         ReturnObject.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cUpdateCommand)
-                                        ctransaction.Rollback()
                                         Return ReturnObject
                                     End Try
 
@@ -251,7 +249,6 @@ Public Class LeaveRequestInfoProxy
                                         ReturnObject.Success = False
                                         ReturnObject.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                         ReturnObject.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cInsertCommand)
-                                        ctransaction.Rollback()
                                         Return ReturnObject
                                     End Try
 
@@ -264,12 +261,12 @@ Public Class LeaveRequestInfoProxy
                             ' Any other failure is reported with the connection string instead of
                             ' a command.
                             ReturnObject.ErrorContext.AdditionalInformation = "Connection String : " & ccn.Connection.ConnectionString
-                            ctransaction.Rollback()
                             Return ReturnObject
                         End Try
                         ctransaction.Commit()
                     End Using
                 End Using
+            End Using
             End Using
         End Using
         Return ReturnObject

@@ -130,7 +130,7 @@ Partial Public Class LeaveTypeProxy
         Using dbConn As New DatabaseConnection
             ' BeginTransaction(True) starts a deferred transaction, so SQLite takes its locks
             ' at the first read or write rather than at once.
-            Dim sqlTrans As SqliteTransaction = dbConn.Connection.BeginTransaction(True)
+            Using sqlTrans As SqliteTransaction = dbConn.Connection.BeginTransaction(True)
             'Prepare the commands
             Dim Checkcmd As New SqliteCommand("Select [LeaveType] from " & ThisTableName & " where LeaveType = @LeaveType", dbConn.Connection, sqlTrans)
             Checkcmd.CommandType = CommandType.Text
@@ -160,7 +160,6 @@ Partial Public Class LeaveTypeProxy
                         srr.Success = False
                         srr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                         srr.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(Checkcmd)
-                        sqlTrans.Rollback()
                         Return srr
                     End Try
                     If RecordExists = True Then
@@ -190,7 +189,6 @@ Partial Public Class LeaveTypeProxy
                             srr.Success = False
                             srr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                             srr.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(Updatecmd)
-                            sqlTrans.Rollback()
                             Return srr
                         End Try
                     Else
@@ -217,7 +215,6 @@ Partial Public Class LeaveTypeProxy
                             srr.Success = False
                             srr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                             srr.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(Insertcmd)
-                            sqlTrans.Rollback()
                             Return srr
                         End Try
                     End If
@@ -226,10 +223,10 @@ Partial Public Class LeaveTypeProxy
                 srr.Success = False
                 srr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                 srr.ErrorContext.AdditionalInformation = "Connection String : " & dbConn.Connection.ConnectionString
-                sqlTrans.Rollback()
                 Return srr
             End Try
             sqlTrans.Commit()
+            End Using
         End Using
         Return srr
     End Function

@@ -131,7 +131,7 @@ Public Class PayScaleProxy
         End If
 
         Using connection As New DatabaseConnection()
-            Dim Transaction As SqliteTransaction = connection.Connection.BeginTransaction(True)
+            Using Transaction As SqliteTransaction = connection.Connection.BeginTransaction(True)
 
             ' PayScale values are bound as Guid text, matching how rows are inserted.
             Using CheckCmd As SqliteCommand = New SqliteCommand("Select [PayScale] from " & TableName & " where PayScale = @PayScale", connection.Connection, Transaction)
@@ -163,7 +163,6 @@ Public Class PayScaleProxy
                                 ReplyContext.Success = False
                                 ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 ReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(CheckCmd)
-                                Transaction.Rollback()
                                 Return ReplyContext
                             End Try
 
@@ -196,7 +195,6 @@ Public Class PayScaleProxy
                                     ReplyContext.Success = False
                                     ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                     ReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(UpdateCmd)
-                                    Transaction.Rollback()
                                     Return ReplyContext
                                 End Try
 
@@ -224,7 +222,6 @@ Public Class PayScaleProxy
                                 ReplyContext.Success = False
                                 ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                 ReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCmd)
-                                Transaction.Rollback()
                                 Return ReplyContext
                             End Try
                         Next
@@ -239,6 +236,7 @@ Public Class PayScaleProxy
                 ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & connection.Connection.ConnectionString
 
             End Try
+            End Using
         End Using
         Return ReplyContext
     End Function

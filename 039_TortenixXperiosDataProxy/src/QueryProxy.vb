@@ -147,7 +147,7 @@ Public Class QueryProxy
         Using cn As New DatabaseConnection
             ' One transaction covers the whole list. True asks Microsoft.Data.Sqlite for a
             ' deferred transaction, which takes locks only on the first read or write.
-            Dim tr As SqliteTransaction = cn.Connection.BeginTransaction(True)
+            Using tr As SqliteTransaction = cn.Connection.BeginTransaction(True)
             Using selectCmd As New SqliteCommand("Select [QueryID] from " & LocalTableName & " where QueryID = @QueryID", cn.Connection, tr)
                 selectCmd.CommandType = CommandType.Text
                 ' This update does not touch RecordDeleted, so updating a row that was
@@ -175,7 +175,6 @@ Public Class QueryProxy
                                 result.Success = False
                                 result.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                 result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(selectCmd)
-                                tr.Rollback()
                                 Return result
                             End Try
                             If RecordExists Then
@@ -210,7 +209,6 @@ Public Class QueryProxy
                                     result.Success = False
                                     result.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                     result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(updateCmd)
-                                    tr.Rollback()
                                     Return result
                                 End Try
                             Else
@@ -239,7 +237,6 @@ Public Class QueryProxy
                                     result.Success = False
                                     result.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                                     result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(InsertCmd)
-                                    tr.Rollback()
                                     Return result
                                 End Try
                             End If
@@ -258,6 +255,7 @@ Public Class QueryProxy
                 ' commit.
                 result.ErrorContext.AdditionalInformation = $"Connection String : {cn.Connection.ConnectionString}"
             End Try
+            End Using
         End Using
         Return result
     End Function

@@ -144,7 +144,7 @@ Public Class RegisterKeyProxy
         Using Connection As New DatabaseConnection
             ' Deferred transaction: SQLite takes its lock at the first read or write, not at
             ' begin.
-            Dim transaction = Connection.Connection.BeginTransaction(True)
+            Using transaction = Connection.Connection.BeginTransaction(True)
 
 
             ' The three commands are built once and reused for every model. Parameters are
@@ -187,7 +187,6 @@ Public Class RegisterKeyProxy
                                     returnReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(selectCommand)
                                     ' Returns before the commit, so rows written earlier in
                                     ' this call are not committed.
-                                    transaction.Rollback()
                                     Return returnReply
                                 End Try
 
@@ -231,7 +230,6 @@ Public Class RegisterKeyProxy
                                         returnReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(updateCommand)
                                         ' As with a failed select, this returns before the
                                         ' commit.
-                                        transaction.Rollback()
                                         Return returnReply
                                     End Try
                                 Else
@@ -268,7 +266,6 @@ Public Class RegisterKeyProxy
                                         returnReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertCommand)
                                         ' Returns before the commit, so rows written earlier in
                                         ' this call are rolled back.
-                                        transaction.Rollback()
                                         Return returnReply
                                     End Try
 
@@ -278,7 +275,6 @@ Public Class RegisterKeyProxy
                             returnReply.Success = False
                             returnReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                             returnReply.ErrorContext.AdditionalInformation = "Connection String : " & Connection.Connection.ConnectionString
-                            transaction.Rollback()
                             Return returnReply
                         End Try
 
@@ -287,6 +283,7 @@ Public Class RegisterKeyProxy
 
                     End Using
                 End Using
+            End Using
             End Using
         End Using
 

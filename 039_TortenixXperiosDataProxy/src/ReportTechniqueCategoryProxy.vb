@@ -113,7 +113,7 @@ Partial Public Class ReportTechniqueCategoryProxy
         Using db As New DatabaseConnection
             ' One transaction covers the whole list. The find, update and insert commands are
             ' built once and reused for every model.
-            Dim tran = db.Connection.BeginTransaction(True)
+            Using tran = db.Connection.BeginTransaction(True)
 
             Dim findSqlCMD As New SqliteCommand("Select [ReportTechniqueCategory] from " + tblReportTechniqueCategory + " where ReportTechniqueCategory = @ReportTechniqueCategory", db.Connection, tran)
             findSqlCMD.CommandType = CommandType.Text
@@ -150,7 +150,6 @@ Partial Public Class ReportTechniqueCategoryProxy
                         reply.Success = False
                         reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                         reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(findSqlCMD)
-                        tran.Rollback()
                         Return reply
                     End Try
 
@@ -181,7 +180,6 @@ Partial Public Class ReportTechniqueCategoryProxy
                             reply.Success = False
                             reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                             reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(UpdateSqlCommand)
-                            tran.Rollback()
                             Return reply
                         End Try
                     Else
@@ -206,7 +204,6 @@ Partial Public Class ReportTechniqueCategoryProxy
                             reply.Success = False
                             reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                             reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(insertSQLCmd)
-                            tran.Rollback()
                             Return reply
                         End Try
                     End If
@@ -216,10 +213,10 @@ Partial Public Class ReportTechniqueCategoryProxy
                 reply.Success = False
                 reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 reply.ErrorContext.AdditionalInformation = "Connection String : " & db.Connection.ConnectionString
-                tran.Rollback()
                 Return reply
             End Try
             tran.Commit()
+            End Using
         End Using
         Return reply
     End Function

@@ -158,7 +158,7 @@ Public Partial Class VisionAssignmentItemProxy
         End If
 
         Using Db As New DatabaseConnection
-            Dim trn As SqliteTransaction = Db.Connection.BeginTransaction(True)
+            Using trn As SqliteTransaction = Db.Connection.BeginTransaction(True)
             ' The check, update and insert commands are built once and reused for every item, so
             ' only their parameters change per pass.
             Using sqlCheck As New SqliteCommand("Select [VisionAssignmentItem] from " & TableName & " where VisionAssignmentItem = @VisionAssignmentItem", Db.Connection, trn)
@@ -194,7 +194,6 @@ Public Partial Class VisionAssignmentItemProxy
                                     Reply.Success = False
                                     Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                     Reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlCheck)
-                                    trn.Rollback()
                                     Return Reply
                                 End Try
 
@@ -227,7 +226,6 @@ Public Partial Class VisionAssignmentItemProxy
                                         Reply.Success = False
                                         Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                         Reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SqlUpdate)
-                                        trn.Rollback()
                                         Return Reply
                                     End Try
                                 Else
@@ -256,7 +254,6 @@ Public Partial Class VisionAssignmentItemProxy
                                         Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                                         Reply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SqlInsert)
                                         ' Returning before the commit rolls back the rows written earlier in this batch.
-                                        trn.Rollback()
                                         Return Reply
                                     End Try
                                 End If
@@ -268,7 +265,6 @@ Public Partial Class VisionAssignmentItemProxy
                             Reply.Success = False
                             Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                             Reply.ErrorContext.AdditionalInformation = "Connection String : " & Db.Connection.ConnectionString
-                            trn.Rollback()
                             Return Reply
                         End Try
                         'Insert or Update records as required
@@ -276,6 +272,7 @@ Public Partial Class VisionAssignmentItemProxy
                 End Using
             End Using
             trn.Commit()
+            End Using
         End Using
 
         Return Reply
