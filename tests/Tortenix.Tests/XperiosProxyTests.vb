@@ -19,6 +19,14 @@ Public Class XperiosProxyTests
         Assert.True(Opened.Success, Opened.ErrorContext?.Message)
     End Function
 
+    Private Shared Function CountRows(Sql As String) As Long
+        Using Db As New DatabaseConnection
+            Using Cmd As New Microsoft.Data.Sqlite.SqliteCommand(Sql, Db.Connection)
+                Return CLng(Cmd.ExecuteScalar())
+            End Using
+        End Using
+    End Function
+
     <Fact>
     Public Async Function AcademicYearTermsStoredForSyncReadBackThroughLookup() As Task
         Await OpenCacheAsync(200101)
@@ -74,11 +82,7 @@ Public Class XperiosProxyTests
             ' while the table still holds it.
             Assert.True((Await Proxy.DeleteAcademicYearTermToSyncAsync(False, Term.AcademicYearTerm)).Success)
             Assert.Empty((Await Proxy.AcademicYearTermLookupAsync()).ModelList)
-            Using Db As New DatabaseConnection
-                Using Cmd As New Microsoft.Data.Sqlite.SqliteCommand("Select count(*) from tblAcademicYearTerm where RecordDeleted = 1", Db.Connection)
-                    Assert.Equal(1L, CLng(Cmd.ExecuteScalar()))
-                End Using
-            End Using
+            Assert.Equal(1L, CountRows("Select count(*) from tblAcademicYearTerm where RecordDeleted = 1"))
         End Using
         Await LocalDatabase.CloseConnections()
     End Function
@@ -95,11 +99,7 @@ Public Class XperiosProxyTests
             Assert.False(Stored.Success)
 
             ' The failed batch is rolled back whole, so the caller can send it again.
-            Using Db As New DatabaseConnection
-                Using Cmd As New Microsoft.Data.Sqlite.SqliteCommand("Select count(*) from tblActivityCategory", Db.Connection)
-                    Assert.Equal(0L, CLng(Cmd.ExecuteScalar()))
-                End Using
-            End Using
+            Assert.Equal(0L, CountRows("Select count(*) from tblActivityCategory"))
         End Using
         Await LocalDatabase.CloseConnections()
     End Function
@@ -117,11 +117,7 @@ Public Class XperiosProxyTests
             Dim Sick As New LeaveTypeModel With {.LeaveTypeDsc = "Sick leave"}
             Dim Stored = Await Proxy.UpdateLeaveTypeListToSyncAsync(True, New List(Of LeaveTypeModel) From {Sick})
             Assert.True(Stored.Success, Stored.ErrorContext?.Message)
-            Using Db As New DatabaseConnection
-                Using Cmd As New Microsoft.Data.Sqlite.SqliteCommand("Select count(*) from tblLeaveType", Db.Connection)
-                    Assert.Equal(1L, CLng(Cmd.ExecuteScalar()))
-                End Using
-            End Using
+            Assert.Equal(1L, CountRows("Select count(*) from tblLeaveType"))
         End Using
         Await LocalDatabase.CloseConnections()
     End Function
