@@ -434,8 +434,8 @@ Public Class LocalDatabase
                             reply.SetFatalError("Delete Local Database", ex, "OpenLocalDatabase", "")
                             Return reply
                         End If
-                        Threading.Thread.Sleep(500)
                     End Try
+                    Await Task.Delay(500)
                 Next
             End If
             IncludesData = True
@@ -666,7 +666,7 @@ Public Class LocalDatabase
                 ' With overwrite set to True, an existing local .sync file of the same name is
                 ' replaced. OpenLocalDatabase closes all connections before reaching this step.
                 If IsMobile Then
-                    zip.GetEntry("TortenixLocal_" & CustomerNo & ".sync").ExtractToFile(LocalDatabasePath & "/TortenixMobile_" & CustomerNo & ".sync", True)
+                    zip.GetEntry("TortenixLocal_" & CustomerNo & ".sync").ExtractToFile(DatabaseName, True)
                 Else
                     zip.ExtractToDirectory(LocalDatabasePath, True)
                 End If

@@ -460,8 +460,8 @@ Public Class LocalDatabase
                             Retval.SetFatalError("Delete Local Database", ex, "OpenLocalDatabase")
                             Return Retval
                         End If
-                        Thread.Sleep(500)
                     End Try
+                    Await Task.Delay(500)
                 End While
             End If
             DownloadSyncDatabase = True
@@ -683,7 +683,7 @@ Download:
                 ' makes it throw. That is why OpenLocalDatabase deletes the local file before a
                 ' reset or version download.
                 If IsMobile Then
-                    Zip.GetEntry("TortenixLocal_" & CustomerNo & ".sync").ExtractToFile(LocalDatabasePath & "/TortenixMobile_" & CustomerNo & ".sync")
+                    Zip.GetEntry("TortenixLocal_" & CustomerNo & ".sync").ExtractToFile(DatabaseName)
                 Else
                     Zip.ExtractToDirectory(LocalDatabasePath)
                 End If
