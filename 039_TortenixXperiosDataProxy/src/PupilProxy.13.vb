@@ -122,7 +122,7 @@ Partial Public Class PupilProxy
                     ' use any of them.
                     cmd.Parameters.AddWithValue("@Debtor", Debtor.ToString)
                     cmd.Parameters.AddWithValue("@PupilID", PupilID.ToString)
-                    cmd.Parameters.AddWithValue("@StartDate", StartDate)
+                    cmd.Parameters.AddWithValue("@StartDate", CoreFunctions.SetSQLiteNullable(StartDate, "DateTime"))
 
                     Dim reader = Await cmd.ExecuteReaderAsync()
                     Using reader
