@@ -37,11 +37,22 @@ Partial Public Class ActivityLevelProxy
                 sSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
                 sSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 sSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-                Call LocalDatabase.ExecuteLocalSQL(sSQL.ToString)
+                Dim _CreateReply = LocalDatabase.ExecuteLocalSQL(sSQL.ToString)
+                If _CreateReply.Success = False Then
+                    _Reply.Success = False
+                    _Reply.ErrorContext = _CreateReply.ErrorContext
+                    Return _Reply
+                End If
+                Dim _SyncReply As ServerReplyContext
                 If _ObjectVersionNo.ReplyObject = -1 Then
-                    Call LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & _ObjectName & "'," & _VersionNo & ")")
+                    _SyncReply = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & _ObjectName & "'," & _VersionNo & ")")
                 Else
-                    Call LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & _VersionNo & " where TableName = '" & _ObjectName & "'")
+                    _SyncReply = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & _VersionNo & " where TableName = '" & _ObjectName & "'")
+                End If
+                If _SyncReply.Success = False Then
+                    _Reply.Success = False
+                    _Reply.ErrorContext = _SyncReply.ErrorContext
+                    Return _Reply
                 End If
                 _Reply.ReplyObject = False
             End If

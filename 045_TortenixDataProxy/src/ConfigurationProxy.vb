@@ -512,7 +512,7 @@ Public Class ConfigurationProxy
 								CommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
 							Else
 								CommandUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
-								CommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", .LastSyncDateTime)
+								CommandUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", .LastSyncDateTime))
 							End If
 
 						End With

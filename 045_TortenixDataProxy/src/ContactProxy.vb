@@ -117,34 +117,74 @@ Partial Public Class ContactProxy
                 bSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
                 bSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
                 cmdContext = LocalDatabase.ExecuteLocalSQL(bSQL.ToString())
+                If cmdContext.Success = False Then
+                    replyContext.Success = False
+                    replyContext.ErrorContext = cmdContext.ErrorContext
+                    Return replyContext
+                End If
 
                 bSQL = New StringBuilder()
                 bSQL.AppendLine("CREATE INDEX " & tableName & "_BusinessType On " & tableName & " (BusinessType)")
                 cmdContext = LocalDatabase.ExecuteLocalSQL(bSQL.ToString())
+                If cmdContext.Success = False Then
+                    replyContext.Success = False
+                    replyContext.ErrorContext = cmdContext.ErrorContext
+                    Return replyContext
+                End If
 
                 bSQL = New StringBuilder()
                 bSQL.AppendLine("CREATE INDEX " & tableName & "_ContactNameContactID On " & tableName & " (ContactName,ContactID)")
                 cmdContext = LocalDatabase.ExecuteLocalSQL(bSQL.ToString())
+                If cmdContext.Success = False Then
+                    replyContext.Success = False
+                    replyContext.ErrorContext = cmdContext.ErrorContext
+                    Return replyContext
+                End If
 
                 bSQL = New StringBuilder()
                 bSQL.AppendLine("CREATE INDEX " & tableName & "_PostCode On " & tableName & " (PostCode)")
                 cmdContext = LocalDatabase.ExecuteLocalSQL(bSQL.ToString())
+                If cmdContext.Success = False Then
+                    replyContext.Success = False
+                    replyContext.ErrorContext = cmdContext.ErrorContext
+                    Return replyContext
+                End If
 
                 bSQL = New StringBuilder()
                 bSQL.AppendLine("CREATE INDEX " & tableName & "_ZendevioContactID On " & tableName & " (ZendevioContactID)")
                 cmdContext = LocalDatabase.ExecuteLocalSQL(bSQL.ToString())
+                If cmdContext.Success = False Then
+                    replyContext.Success = False
+                    replyContext.ErrorContext = cmdContext.ErrorContext
+                    Return replyContext
+                End If
 
                 bSQL = New StringBuilder()
                 bSQL.AppendLine("CREATE INDEX " & tableName & "_Town On " & tableName & " (Town)")
                 cmdContext = LocalDatabase.ExecuteLocalSQL(bSQL.ToString())
+                If cmdContext.Success = False Then
+                    replyContext.Success = False
+                    replyContext.ErrorContext = cmdContext.ErrorContext
+                    Return replyContext
+                End If
 
                 bSQL = New StringBuilder()
                 bSQL.AppendLine("CREATE INDEX " & tableName & "_Email On " & tableName & " (Email)")
                 cmdContext = LocalDatabase.ExecuteLocalSQL(bSQL.ToString())
+                If cmdContext.Success = False Then
+                    replyContext.Success = False
+                    replyContext.ErrorContext = cmdContext.ErrorContext
+                    Return replyContext
+                End If
 
                 bSQL = New StringBuilder()
                 bSQL.AppendLine("CREATE INDEX " & tableName & "_WorkEmail On " & tableName & " (WorkEmail)")
                 cmdContext = LocalDatabase.ExecuteLocalSQL(bSQL.ToString())
+                If cmdContext.Success = False Then
+                    replyContext.Success = False
+                    replyContext.ErrorContext = cmdContext.ErrorContext
+                    Return replyContext
+                End If
 
                 ' A version of -1 is taken to mean tblSyncTables has no row for this table, so one
                 ' is inserted. Any other value updates the existing row.
@@ -152,6 +192,11 @@ Partial Public Class ContactProxy
                     cmdContext = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & tableName & "'," & requiredVersionNo & ")")
                 Else
                     cmdContext = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=" & requiredVersionNo & " where TableName = '" & tableName & "'")
+                End If
+                If cmdContext.Success = False Then
+                    replyContext.Success = False
+                    replyContext.ErrorContext = cmdContext.ErrorContext
+                    Return replyContext
                 End If
 
                 replyContext.ReplyObject = False
