@@ -68,7 +68,6 @@ Partial Public Class DLInvoiceProxy
                 If dbct.Success = False Then
                     retVal.Success = False
                     retVal.ErrorContext = dbct.ErrorContext
-                    retVal.ReplyObject = False
                     Return retVal
                 End If
             Next

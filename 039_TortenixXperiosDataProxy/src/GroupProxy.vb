@@ -78,7 +78,6 @@ Partial Public Class GroupProxy
 					If Not createReply.Success Then
 						value.Success = False
 						value.ErrorContext = createReply.ErrorContext
-						value.ReplyObject = False
 						Return value
 					End If
 				Next
