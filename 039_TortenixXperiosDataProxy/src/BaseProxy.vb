@@ -181,7 +181,7 @@ Public MustInherit Class BaseProxy
         Dim _msg = Await Response.Content.ReadAsStringAsync.ConfigureAwait(False)
 
         Dim _error As New ErrorContext("Http Error " & Response.StatusCode & " - " & Response.StatusCode.ToString, "", "")
-        _error.AdditionalInformation = Response.RequestMessage.ToString
+        _error.AdditionalInformation = Response.RequestMessage.Method.ToString() & " " & Response.RequestMessage.RequestUri.ToString()
 
         _error.MethodName = URL
 
@@ -238,7 +238,7 @@ Public MustInherit Class BaseProxy
 
 
                             If Not ProxyHelper.DataMgrInstance = DataEnums.DataMgrInstanceEnum.InMemoryDB Then
-                                ServerReplyContext.ErrorContext.AdditionalInformation = _Response.RequestMessage.ToString
+                                ServerReplyContext.ErrorContext.AdditionalInformation = _Response.RequestMessage.Method.ToString() & " " & _Response.RequestMessage.RequestUri.ToString()
                             End If
 
                         Else

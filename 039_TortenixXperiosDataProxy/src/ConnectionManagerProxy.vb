@@ -68,7 +68,7 @@ Public Class ConnectionManagerProxy
                         Dim errorMessage = Await _resultHM.Content.ReadAsStringAsync().ConfigureAwait(False)
                         ' VB's & turns the enum into its number, so a 404 reads "Http Error 404 -
                         ' NotFound".
-                        _return.ErrorContext = New Core.ErrorContext("Http Error " & _resultHM.StatusCode & " - " & _resultHM.StatusCode.ToString, "", "") With {.Message = errorMessage, .AdditionalInformation = _resultHM.RequestMessage.ToString, .MethodName = _APICall}
+                        _return.ErrorContext = New Core.ErrorContext("Http Error " & _resultHM.StatusCode & " - " & _resultHM.StatusCode.ToString, "", "") With {.Message = errorMessage, .AdditionalInformation = _resultHM.RequestMessage.Method.ToString() & " " & _resultHM.RequestMessage.RequestUri.ToString(), .MethodName = _APICall}
                     End If
                 End Using
             End Using
@@ -98,7 +98,7 @@ Public Class ConnectionManagerProxy
                     Else
                         _return.Success = False
                         Dim errorMessage = Await _resultHM.Content.ReadAsStringAsync().ConfigureAwait(False)
-                        _return.ErrorContext = New Core.ErrorContext("Http Error " & _resultHM.StatusCode & " - " & _resultHM.StatusCode.ToString, "", "") With {.Message = errorMessage, .AdditionalInformation = _resultHM.RequestMessage.ToString, .MethodName = _APICall}
+                        _return.ErrorContext = New Core.ErrorContext("Http Error " & _resultHM.StatusCode & " - " & _resultHM.StatusCode.ToString, "", "") With {.Message = errorMessage, .AdditionalInformation = _resultHM.RequestMessage.Method.ToString() & " " & _resultHM.RequestMessage.RequestUri.ToString(), .MethodName = _APICall}
                     End If
                 End Using
             End Using
@@ -135,7 +135,7 @@ Public Class ConnectionManagerProxy
                     Else
                         _return.Success = False
                         Dim errorMessage = Await hrm.Content.ReadAsStringAsync().ConfigureAwait(False)
-                        _return.ErrorContext = New Core.ErrorContext("Http Error " & hrm.StatusCode & " - " & hrm.StatusCode.ToString, "", "") With {.Message = errorMessage, .AdditionalInformation = hrm.RequestMessage.ToString, .MethodName = _APICall}
+                        _return.ErrorContext = New Core.ErrorContext("Http Error " & hrm.StatusCode & " - " & hrm.StatusCode.ToString, "", "") With {.Message = errorMessage, .AdditionalInformation = hrm.RequestMessage.Method.ToString() & " " & hrm.RequestMessage.RequestUri.ToString(), .MethodName = _APICall}
                     End If
                 End Using
             End Using
@@ -164,7 +164,7 @@ Public Class ConnectionManagerProxy
                     Else
                         _return.Success = False
                         Dim errorMessage = Await hrm.Content.ReadAsStringAsync().ConfigureAwait(False)
-                        _return.ErrorContext = New Core.ErrorContext("Http Error " & hrm.StatusCode & " - " & hrm.StatusCode.ToString, "", "") With {.Message = errorMessage, .AdditionalInformation = hrm.RequestMessage.ToString, .MethodName = _APICall}
+                        _return.ErrorContext = New Core.ErrorContext("Http Error " & hrm.StatusCode & " - " & hrm.StatusCode.ToString, "", "") With {.Message = errorMessage, .AdditionalInformation = hrm.RequestMessage.Method.ToString() & " " & hrm.RequestMessage.RequestUri.ToString(), .MethodName = _APICall}
                     End If
                 End Using
             End Using
@@ -193,7 +193,7 @@ Public Class ConnectionManagerProxy
                     Else
                         _return.Success = False
                         Dim errorMessage = Await hrm.Content.ReadAsStringAsync().ConfigureAwait(False)
-                        _return.ErrorContext = New Core.ErrorContext("Http Error " & hrm.StatusCode & " - " & hrm.StatusCode.ToString, "", "") With {.Message = errorMessage, .AdditionalInformation = hrm.RequestMessage.ToString, .MethodName = _APICall}
+                        _return.ErrorContext = New Core.ErrorContext("Http Error " & hrm.StatusCode & " - " & hrm.StatusCode.ToString, "", "") With {.Message = errorMessage, .AdditionalInformation = hrm.RequestMessage.Method.ToString() & " " & hrm.RequestMessage.RequestUri.ToString(), .MethodName = _APICall}
                     End If
                 End Using
             End Using
