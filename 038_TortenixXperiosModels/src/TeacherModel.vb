@@ -336,7 +336,7 @@ Public Class TeacherModel
 		IndependentSpecialPost16InstitutionTeacher = 4
 		<Description("Youth Support Worker")>
 		YouthSupportWorker = 4096
-		<Description("ndependent School Learning Support Worker")>
+		<Description("Independent School Learning Support Worker")>
 		IndependentSchoolLearningSupportWorker = 512
 		<Description("Work Based Learning Practitioner")>
 		WorkBasedLearningPractitioner = 64
