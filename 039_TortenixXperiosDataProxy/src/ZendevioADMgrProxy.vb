@@ -302,7 +302,7 @@ Public Class ZendevioADMgrProxy
 
 		' ForcePasswordChange is written by Boolean.ToString as "True" or "False", and it is
 		' False when the caller omits it.
-		Dim sParams As String = String.Format("ZendevioID={0}&ZendevioContactRead={1}&ForcePasswordChange={2}", ZendevioID.ToString, Uri.EscapeDataString(If(Password, String.Empty)), ForcePasswordChange)
+		Dim sParams As String = String.Format("ZendevioID={0}&ForcePasswordChange={1}", ZendevioID.ToString, ForcePasswordChange)
 		sReplyContext = Await PostObjectAsync("ZendevioADMgr/ResetZendevioContactPassword", sParams, Password).ConfigureAwait(False)
 		Return sReplyContext
 
