@@ -37,7 +37,7 @@ Public Class MainWindowViewModel
     Private UpdateLocation As String
     Private Doc As XDocument = Nothing
     Private LogFileWriter As StreamWriter
-    Private ProxyHost As String
+    Private ProxyHost As String = ""
     Private ProxyPort As Integer
 
     Private Shared Sub EnsureDesktopShortcut()
@@ -92,6 +92,7 @@ Public Class MainWindowViewModel
         Task.Run(
            Async Function()
                Dim NewFilesProcessed As Boolean = Await CheckForNewFiles(DistributionTypeStr)
+               LogFileWriter?.Close()
                Application.Current.Dispatcher.Invoke(
                    Async Function()
                        If NewFilesProcessed Then
@@ -579,6 +580,7 @@ Public Class MainWindowViewModel
                     fi.CopyTo(ExecutingFolder & "\" & fi.Name, True)
                     LogFileWriter.WriteLine(Now.ToString & " - " & fi.FullName & " moved to " & ExecutingFolder & "\" & fi.Name)
                 Catch ex As Exception
+                    LogFileWriter.WriteLine(Now.ToString & " - " & "Copy Json's Failed for " & fi.Name & " " & ex.Message)
                 End Try
             Next
         Catch ex As Exception
@@ -1131,10 +1133,11 @@ Public Class MainWindowViewModel
             Dim proxy = New WebProxy With {.Address = New Uri($"http://{Me.ProxyHost}:{Me.ProxyPort}")}
             handler.Proxy = proxy
         End If
-        Dim client As New HttpClient(handler)
-        Using s = Await client.GetStreamAsync(URL)
-            Using fs = New FileStream(FileName, FileMode.Create)
-                Await s.CopyToAsync(fs)
+        Using client As New HttpClient(handler)
+            Using s = Await client.GetStreamAsync(URL)
+                Using fs = New FileStream(FileName, FileMode.Create)
+                    Await s.CopyToAsync(fs)
+                End Using
             End Using
         End Using
 
