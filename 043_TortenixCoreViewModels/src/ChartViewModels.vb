@@ -60,7 +60,7 @@ Partial Public Class SeriesViewModel
         End Get
         Set(value As String)
             If ChangePropertyValue(m_TitlePath, value) Then
-                RaisePropertyChanged("TitlePath")
+                RaisePropertyChanged("Title")
             End If
         End Set
     End Property
