@@ -92,10 +92,9 @@ Public MustInherit Class DialogBaseViewModel
                        Dim Result As ServerReplyContext = OKToSave()
                        ' If validation fails, the errors are shown and the dialog stays open.
                        If Result.Success Then
-                           ' "SaveRecord" is not one of the keys handled by name, so it goes to
-                           ' ProcessCommand. The call is not awaited, so True is returned
-                           ' straight away.
-                           MenuBarButtonCommandExecute("SaveRecord")
+                           ' Saving goes through SaveAction, as Save-and-close does; the dialog
+                           ' then closes.
+                           SaveAction.Invoke()
                            Return True
                        End If
                        BaseViewModel.DisplayErrorMessage("OK to Exit", Result.ErrorContext)
