@@ -68,7 +68,7 @@ Public Class DisplayPanelCollectionViewModel
         ' one passed in.
         Me.DisplayPanels.Clear()
         Me.AddPanel(p.View, ViewModel, p.MenuItemKey, True)
-        Me.SelectedPanel = 0
+        If Me.SelectedPanel = 0 Then Me.RaisePropertyChanged("CurrentDisplayPanel") Else Me.SelectedPanel = 0
 
     End Sub
 
@@ -142,7 +142,7 @@ Public Class DisplayPanelCollectionViewModel
         If DisplayPanelViewModel.MenuItemKey <> "" Then DisplayPanelViewModel.EndSession()
         DisplayPanels.Remove(DisplayPanelViewModel)
         ' Selection moves to the last remaining panel, or -1 when none are left.
-        Me.SelectedPanel = DisplayPanels.Count - 1
+        If Me.SelectedPanel = DisplayPanels.Count - 1 Then Me.RaisePropertyChanged("CurrentDisplayPanel") Else Me.SelectedPanel = DisplayPanels.Count - 1
 
     End Sub
 
