@@ -34,7 +34,7 @@ Public Class HTMLEditorViewModel
             ' Only a real change marks the dialog Modified and refreshes the toolbar; assigning
             ' the same text leaves both untouched.
             If ChangePropertyValue(Me.m_BodyHTML, value) Then
-                RaisePropertyChanged("HTML")
+                RaisePropertyChanged("BodyHTML")
                 Modified = True
                 RefreshToolBar(False)
             End If
