@@ -17,10 +17,11 @@ Partial Public Class HelpPopupViewModel
 
     Public Sub New()
         DisplayState = False
-        ' The timer runs from construction at 10 seconds, before any text is set, and keeps firing
-        ' each interval since AutoReset stays at its default.
+        ' The timer runs from construction at 10 seconds, before any text is set, and fires once
+        ' per start since AutoReset is off.
         HelpTimer = New Timers.Timer
         HelpTimer.Interval = 10000
+        HelpTimer.AutoReset = False
         HelpTimer.Start()
         ' Elapsed is raised on a thread-pool thread, so this change notice arrives off the UI
         ' thread.
@@ -64,6 +65,10 @@ Partial Public Class HelpPopupViewModel
         Set(value As Boolean)
 
             If ChangePropertyValue(Me.m_DisplayState, value) Then
+                If value Then
+                    HelpTimer.Stop()
+                    HelpTimer.Start()
+                End If
                 RaisePropertyChanged("DisplayState")
             End If
         End Set
