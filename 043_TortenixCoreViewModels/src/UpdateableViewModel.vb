@@ -500,6 +500,9 @@ Partial Public MustInherit Class UpdateableViewModel
     Set(value As TortenixCoreEnums.ViewModeEnum)
       If ChangePropertyValue(m_ViewMode, value) Then
         RaisePropertyChanged(NameOf(ViewMode))
+        RaisePropertyChanged(NameOf(ViewModeVisible))
+        RaisePropertyChanged(NameOf(EditModeVisible))
+        ViewModeChanged()
       End If
     End Set
   End Property
