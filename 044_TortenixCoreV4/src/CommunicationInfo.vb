@@ -308,7 +308,7 @@ Public Class CommunicationInfo
 
 #Region "Constructor"
 
-    Public Sub New(Table As String, OriginatingContactIDColumn As String, ContactPropertyName As String, RecipientIDColumn As UIntPtr, Description As String, Optional MenuTypeSelection As MenuTypeSelectionEnum = MenuTypeSelectionEnum.SingleAndMultipleSelection)
+    Public Sub New(Table As String, OriginatingContactIDColumn As String, ContactPropertyName As String, RecipientIDColumn As String, Description As String, Optional MenuTypeSelection As MenuTypeSelectionEnum = MenuTypeSelectionEnum.SingleAndMultipleSelection)
 
         ' ClearValues runs first so that a property not set below reads "" rather than Nothing,
         ' which lets GetSchemaMatches call ToLower on it.
@@ -316,15 +316,17 @@ Public Class CommunicationInfo
         Me.Table = Table
         Me.ContactPropertyName = ContactPropertyName
         Me.OriginatingContactIDColumn = OriginatingContactIDColumn
+        Me.RecipientIDColumn = RecipientIDColumn
         Me.Description = Description
         Me.MenuTypeSelection = MenuTypeSelection
     End Sub
 
-    Public Sub New(Table As String, OriginatingContactIDColumn As String, ContactPropertyName As String, RecipientIDColumn As UIntPtr, Description As String, Name As String, JobTitle As String, EmailAddress As String, Optional MenuTypeSelection As MenuTypeSelectionEnum = MenuTypeSelectionEnum.SingleAndMultipleSelection)
+    Public Sub New(Table As String, OriginatingContactIDColumn As String, ContactPropertyName As String, RecipientIDColumn As String, Description As String, Name As String, JobTitle As String, EmailAddress As String, Optional MenuTypeSelection As MenuTypeSelectionEnum = MenuTypeSelectionEnum.SingleAndMultipleSelection)
         ClearValues()
         Me.Table = Table
         Me.ContactPropertyName = ContactPropertyName
         Me.OriginatingContactIDColumn = OriginatingContactIDColumn
+        Me.RecipientIDColumn = If(RecipientIDColumn, "")
         Me.Description = Description
         Me.Name = Name
         Me.JobTitle = JobTitle
@@ -542,7 +544,12 @@ Public Class CommunicationInfo
             For Each columninfo As DataRow In SQLSchemaInfo.Rows
                 'get wanted column
 
-                If columninfo("BaseTableName") IsNot DBNull.Value Then
+                If columninfo("BaseTableName") Is DBNull.Value OrElse columninfo("IsAliased") = True Then
+                    If CStr(columninfo("ColumnName")).ToLower = Me.Name.ToLower Then
+                        foundName = True
+                        Exit For
+                    End If
+                Else
                     If CStr(columninfo("BaseTableName")).ToLower = Me.Table.ToLower And CStr(columninfo("ColumnName")).ToLower = Me.Name.ToLower Then
                         foundName = True
                         Exit For
