@@ -29,6 +29,7 @@ Public Class CompressStream
                 result = ms.ToArray
             End Using
         End Using
+        System.IO.File.Delete(tempFile)
         Return result
 
     End Function
@@ -48,7 +49,7 @@ Public Class CompressStream
         End Using
 
         Using outFile As New System.IO.MemoryStream()
-            Using fsCompressed As New System.IO.FileStream(tempFile, System.IO.FileMode.Open)
+            Using fsCompressed As New System.IO.FileStream(tempFile, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.None, 4096, System.IO.FileOptions.DeleteOnClose)
                 Using ds As New DeflateStream(fsCompressed, CompressionMode.Decompress)
                     Dim result() As Byte
                     Using ms As New IO.MemoryStream()
@@ -65,13 +66,9 @@ Public Class CompressStream
     Public Sub CopyDeflateStream(ByVal inStream As Stream, ByRef outStream As Stream)
 
         Dim readByte As Integer = inStream.ReadByte()
-        Do
+        Do While readByte <> -1
             outStream.WriteByte(CByte(readByte))
             readByte = inStream.ReadByte()
-            If (readByte = -1) Then
-                outStream.SetLength(outStream.Length() - 1)    'Strip off End of Stream character of 255 (EFBFBD)
-                Exit Do
-            End If
         Loop
 
         outStream.Flush()
