@@ -39,7 +39,7 @@ Public Class ContactActivity
         End With
 
         Using Provider As New Tortenix.CoreV4.ContactActivity(Me.ConnectionKey)
-            If SharedAttachments IsNot Nothing AndAlso Attachments IsNot Nothing Then
+            If SharedAttachments IsNot Nothing Then
 
                 tblContactActivity.Attachment = True
                 'Shared Attachments
