@@ -58,15 +58,16 @@ Public Class ContactActivitySharedAttachment
     ''' </summary>
     Sub New(ByVal FileName As String)
         Try
-            Dim impFile As IO.FileStream = IO.File.Open(FileName, System.IO.FileMode.Open, IO.FileAccess.Read)
-            Dim fileLength As Long
-            fileLength = impFile.Length
-            Dim fileBytes(fileLength - 1) As Byte
-            impFile.Read(fileBytes, 0, fileLength)
-            impFile.Close()
-            AttachmentName = System.IO.Path.GetFileName(FileName)
-            AttachmentType = ContactActivityAttachmentTypeEnum.File
-            Attachment = fileBytes
+            Using impFile As IO.FileStream = IO.File.Open(FileName, System.IO.FileMode.Open, IO.FileAccess.Read)
+                Dim fileLength As Long
+                fileLength = impFile.Length
+                Dim fileBytes(fileLength - 1) As Byte
+                impFile.Read(fileBytes, 0, fileLength)
+                impFile.Close()
+                AttachmentName = System.IO.Path.GetFileName(FileName)
+                AttachmentType = ContactActivityAttachmentTypeEnum.File
+                Attachment = fileBytes
+            End Using
 
         Catch ex As Exception
 
