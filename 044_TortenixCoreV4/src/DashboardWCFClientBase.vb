@@ -77,7 +77,8 @@ Public MustInherit Class DashboardWCFClientBase(Of T As Class)
                 httpsBinding.ReceiveTimeout = New TimeSpan(0, 30, 0)
                 httpsBinding.CloseTimeout = New TimeSpan(0, 30, 0)
                 httpsBinding.OpenTimeout = New TimeSpan(0, 30, 0)
-                For Each element As BindingElement In httpsBinding.CreateBindingElements()
+                Dim customHttpsBinding As New CustomBinding(httpsBinding)
+                For Each element As BindingElement In customHttpsBinding.Elements
                     If element.GetType() Is GetType(HttpsTransportBindingElement) Then
                         With CType(element, HttpsTransportBindingElement)
                             .KeepAliveEnabled = False
@@ -86,7 +87,7 @@ Public MustInherit Class DashboardWCFClientBase(Of T As Class)
                         End With
                     End If
                 Next
-                m_BindingForEndpoint = httpsBinding
+                m_BindingForEndpoint = customHttpsBinding
             End If
             Return m_BindingForEndpoint
         End Get
