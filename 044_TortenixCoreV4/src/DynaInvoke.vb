@@ -24,13 +24,13 @@ Public Class DynaInvoke
             Next
             message &= vbCrLf & vbCrLf & "Program will terminate"
             Console.WriteLine(message)
-            ' Any failure ends the whole process with exit code 0, so the Return below is
+            ' Any failure ends the whole process with exit code 1, so the Return below is
             ' reached only if Exit returns.
-            Environment.Exit(0)
+            Environment.Exit(1)
             Return Nothing
         Catch ex As Exception
             Console.WriteLine("Error in Method : Tortenix.Zendevio.DataProxyBase DynaInvoke -> InvokeMethod" & vbCrLf & "Error           : " & ex.Message & vbCrLf & "ClassName       : " & ClassName & vbCrLf & vbCrLf & "Program will terminate")
-            Environment.Exit(0)
+            Environment.Exit(1)
             Return Nothing
         End Try
     End Function
@@ -39,8 +39,12 @@ Public Class DynaInvoke
         ' Entries are keyed as "assembly/class". A Nothing placeholder marks a lookup in
         ' progress, so concurrent callers wait in the poll loop below instead of loading
         ' again.
-        If Not ClassReferences.ContainsKey(AssemblyName & "/" & ClassName) Then
-            ClassReferences.Add(AssemblyName & "/" & ClassName, Nothing)
+        Dim isNew As Boolean = False
+        SyncLock ClassReferences
+            isNew = Not ClassReferences.ContainsKey(AssemblyName & "/" & ClassName)
+            If isNew Then ClassReferences.Add(AssemblyName & "/" & ClassName, Nothing)
+        End SyncLock
+        If isNew Then
             Dim loadedAssembly As Assembly = Nothing
             ' Each assembly is loaded at most once and then reused for every class it
             ' contains.
@@ -59,13 +63,13 @@ Public Class DynaInvoke
                         dllFile = New FileInfo(dllPath)
                         If Not dllFile.Exists Then
                             position = folder.IndexOf("\assembly")
-                            dllPath = FindDLL(AssemblyName, New DirectoryInfo(folder.Substring(1, position + 13)))
+                            dllPath = FindDLL(AssemblyName, New DirectoryInfo(folder.Substring(0, position + 13)))
                         End If
                     Else
                         Dim winformsPosition As Integer = folder.LastIndexOf(".Winforms")
                         ' The assembly is searched for in the "<name>\bin" folder beside the
                         ' ".Winforms" directory the program runs from.
-                        dllPath = FindDLL(AssemblyName & ".dll", New DirectoryInfo(folder.Substring(0, winformsPosition) & ".Winforms\" & AssemblyName & "\bin"))
+                        If winformsPosition >= 0 Then dllPath = FindDLL(AssemblyName & ".dll", New DirectoryInfo(folder.Substring(0, winformsPosition) & ".Winforms\" & AssemblyName & "\bin"))
                     End If
                     dllFile = New FileInfo(dllPath)
                     If Not dllFile.Exists Then
@@ -85,7 +89,9 @@ Public Class DynaInvoke
                     ' An instance is created here as well, so the constructor also runs once
                     ' during lookup.
                     Dim info As New DynaClassInfo(classType, Activator.CreateInstance(classType))
-                    ClassReferences(AssemblyName & "/" & ClassName) = info
+                    SyncLock ClassReferences
+                        ClassReferences(AssemblyName & "/" & ClassName) = info
+                    End SyncLock
                     Return info
                 End If
             Next
@@ -107,7 +113,7 @@ Public Class DynaInvoke
             If AssemblyName.ToLower() = dllFile.Name.ToLower() Then Return dllFile.FullName
         Next
         For Each subDirectory As DirectoryInfo In DirInfo.GetDirectories()
-            If subDirectory.Name.Contains("\bin") Then
+            If subDirectory.FullName.Contains("\bin") Then
                 Dim found As String = FindDLL(AssemblyName, subDirectory)
                 If found <> "" Then Return found
             End If
