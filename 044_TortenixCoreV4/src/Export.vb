@@ -74,8 +74,9 @@ Public Class Export
     Exportbgw.WorkerReportsProgress = True
 
     strFilename = IO.Path.GetTempFileName
+    IO.File.Delete(strFilename)
     ' Reuses the unique temp name with an .xls extension in the same folder, e.g. tmpA1B2.tmp
-    ' becomes tmpA1B2.xls. GetTempFileName has already created the .tmp file itself.
+    ' becomes tmpA1B2.xls. The .tmp file GetTempFileName created is deleted above.
     strFilename = IO.Path.GetDirectoryName(strFilename) + "\" + IO.Path.GetFileNameWithoutExtension(strFilename) + ".xls"
 
     '  Start the Background Worker
@@ -94,6 +95,7 @@ Public Class Export
     Exportbgw.WorkerReportsProgress = True
 
     strFilename = IO.Path.GetTempFileName
+    IO.File.Delete(strFilename)
     strFilename = IO.Path.GetDirectoryName(strFilename) + "\" + IO.Path.GetFileNameWithoutExtension(strFilename) + ".xls"
 
     '  Start the Background Worker
@@ -180,7 +182,7 @@ Public Class Export
           Next
 
           ' Check it is an RTF field
-          If drInfo("isRTF") = True Then
+          If drInfo IsNot Nothing AndAlso drInfo("Columnname") = e.GridColumn.Key AndAlso drInfo("isRTF") = True Then
             If e.Value = "" Then
               e.Workbook.WindowOptions.SelectedWorksheet.Rows(e.CurrentRowIndex).Cells(e.CurrentColumnIndex).Value = ""
             Else
@@ -188,9 +190,12 @@ Public Class Export
               If Asc(e.Value) = 123 Then
                 strRtf = e.Value
                 rtbBox = New RichTextBox
-                rtbBox.Rtf = strRtf
-                e.Workbook.WindowOptions.SelectedWorksheet.Rows(e.CurrentRowIndex).Cells(e.CurrentColumnIndex).Value = rtbBox.Text
-                rtbBox.Dispose()
+                Try
+                  rtbBox.Rtf = strRtf
+                  e.Workbook.WindowOptions.SelectedWorksheet.Rows(e.CurrentRowIndex).Cells(e.CurrentColumnIndex).Value = rtbBox.Text
+                Finally
+                  rtbBox.Dispose()
+                End Try
               Else
                 ' Set cell value as it is
                 e.Workbook.WindowOptions.SelectedWorksheet.Rows(e.CurrentRowIndex).Cells(e.CurrentColumnIndex).Value = e.Value
