@@ -166,6 +166,9 @@ Public Class IPPhoneManager
 			m_vapi.Close()
 			m_vapi = Nothing
 		Else
+			m_LoggedIn = False
+			m_vapi.Close()
+			m_vapi = Nothing
 			Throw New Exception("IPPhoneManager Not Connected")
 		End If
 	End Sub
