@@ -39,7 +39,10 @@ Public Class LookupCacheManager(Of T As Tortenix.Manager.DataObject.DataObjectLo
                     fs.Flush()
                 End Using
                 HashTable.Item(fp) = dsCacheObject
-                Return dsCacheObject
+                Dim loadedObject As New Tortenix.Manager.DataObject.DataObjectLookupBase(Of T)
+                loadedObject.LookupList = dsCacheObject.LookupList.ToList
+                loadedObject.LastServerRefresh = dsCacheObject.LastServerRefresh
+                Return loadedObject
             End If
         Catch ex As Exception
         End Try
@@ -50,7 +53,7 @@ Public Class LookupCacheManager(Of T As Tortenix.Manager.DataObject.DataObjectLo
         Try
             Dim cacheFileName As String = getLookupCacheFilePath()
             HashTable.Item(cacheFileName) = objectForCache
-            Using fs As New FileStream(cacheFileName, FileMode.OpenOrCreate)
+            Using fs As New FileStream(cacheFileName, FileMode.Create)
                 Dim bf As New BinaryFormatter
                 bf.Serialize(fs, objectForCache)
                 fs.Flush()
