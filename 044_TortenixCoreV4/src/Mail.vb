@@ -45,6 +45,10 @@ Public Class Mail
         Dim oAltView As AlternateView
         Dim message As MailMessage = Nothing
 
+        ' The message, its views and their linked resources are released when this method
+        ' ends. Attachments belong to the caller and are detached first so they stay open.
+        Try
+
         Try
 
             message = New MailMessage
@@ -197,23 +201,24 @@ Public Class Mail
 
             Else
 
-                Dim TortenixSmtpClient As New Net.Mail.SmtpClient(curSMTPSettings.SMTPServer, curSMTPSettings.SMTPPortNo)
-                ' With no username, the process's default network credentials are used. EnableSsl
-                ' is set only in the credentialed branch.
-                If curSMTPSettings.SMTPUsername = "" Then
-                    TortenixSmtpClient.Credentials = System.Net.CredentialCache.DefaultNetworkCredentials
-                Else
-                    Dim semanticNetworkCredentials = New System.Net.NetworkCredential
+                Using TortenixSmtpClient As New Net.Mail.SmtpClient(curSMTPSettings.SMTPServer, curSMTPSettings.SMTPPortNo)
+                    ' With no username, the process's default network credentials are used. EnableSsl
+                    ' is set only in the credentialed branch.
+                    If curSMTPSettings.SMTPUsername = "" Then
+                        TortenixSmtpClient.Credentials = System.Net.CredentialCache.DefaultNetworkCredentials
+                    Else
+                        Dim semanticNetworkCredentials = New System.Net.NetworkCredential
 
-                    semanticNetworkCredentials.UserName = curSMTPSettings.SMTPUsername
-                    semanticNetworkCredentials.Password = curSMTPSettings.getPlainTextPassword
-                    semanticNetworkCredentials.Domain = curSMTPSettings.SMTPDomainName
+                        semanticNetworkCredentials.UserName = curSMTPSettings.SMTPUsername
+                        semanticNetworkCredentials.Password = curSMTPSettings.getPlainTextPassword
+                        semanticNetworkCredentials.Domain = curSMTPSettings.SMTPDomainName
 
-                    TortenixSmtpClient.UseDefaultCredentials = False
-                    TortenixSmtpClient.Credentials = semanticNetworkCredentials
-                    TortenixSmtpClient.EnableSsl = curSMTPSettings.SMTPEnableSSl
-                End If
-                TortenixSmtpClient.Send(message)
+                        TortenixSmtpClient.UseDefaultCredentials = False
+                        TortenixSmtpClient.Credentials = semanticNetworkCredentials
+                        TortenixSmtpClient.EnableSsl = curSMTPSettings.SMTPEnableSSl
+                    End If
+                    TortenixSmtpClient.Send(message)
+                End Using
                 ResultMessage = "Sent"
             End If
 
@@ -243,6 +248,13 @@ Public Class Mail
         End Try
 
         Return True
+
+        Finally
+            If message IsNot Nothing Then
+                message.Attachments.Clear()
+                message.Dispose()
+            End If
+        End Try
 
     End Function
 
@@ -291,8 +303,8 @@ Public Class Mail
             End If
         End If
 
-        Dim AccessHTMLText As String = "Message from " & CustomerName & "<br/><br/>"
-        AccessHTMLText &= "Dear " & RecipientFirstName & ",<br/><br/>" &
+        Dim AccessHTMLText As String = "Message from " & System.Net.WebUtility.HtmlEncode(CustomerName) & "<br/><br/>"
+        AccessHTMLText &= "Dear " & System.Net.WebUtility.HtmlEncode(RecipientFirstName) & ",<br/><br/>" &
         "We are pleased to let you know that you now have access to our online portal. Please click on the link below which will take you to the login page<br/><br/>" &
          URLRoot & CustomerNumber & "<br/><br/>"
         ' Sign-in details, including the password, are written only when a new account was
@@ -323,6 +335,9 @@ Public Class Mail
         AccessPlainText &= curConfiguration.BusinessName
 
 
+        ' The message, its views and their linked resources are released when this method ends.
+        Try
+
         Try
             message = New MailMessage
             message.From = New System.Net.Mail.MailAddress(MailFrom)
@@ -344,8 +359,8 @@ Public Class Mail
             Dim LinkedResources As New List(Of LinkedResource)
             message.IsBodyHtml = True
 
-            ' The generated body has no img tags of its own. Only tags inside the inserted names
-            ' or business name could match here.
+            ' The generated body has no img tags of its own. Only tags inside the inserted business
+            ' name or sign-in details could match here.
             Dim imageMatch As MatchCollection = Regex.Matches(StrBodyText, imgRegexTemplate, RegexOptions.Multiline Or RegexOptions.IgnoreCase Or RegexOptions.IgnorePatternWhitespace)
             Dim aliasId As Integer = 1
             For Each groups As Match In imageMatch
@@ -412,21 +427,22 @@ Public Class Mail
 
             Else
 
-                Dim TortenixSmtpClient As New Net.Mail.SmtpClient(curSMTPSettings.SMTPServer, curSMTPSettings.SMTPPortNo)
-                If curSMTPSettings.SMTPUsername = "" Then
-                    TortenixSmtpClient.Credentials = System.Net.CredentialCache.DefaultNetworkCredentials
-                Else
-                    Dim semanticNetworkCredentials = New System.Net.NetworkCredential
+                Using TortenixSmtpClient As New Net.Mail.SmtpClient(curSMTPSettings.SMTPServer, curSMTPSettings.SMTPPortNo)
+                    If curSMTPSettings.SMTPUsername = "" Then
+                        TortenixSmtpClient.Credentials = System.Net.CredentialCache.DefaultNetworkCredentials
+                    Else
+                        Dim semanticNetworkCredentials = New System.Net.NetworkCredential
 
-                    semanticNetworkCredentials.UserName = curSMTPSettings.SMTPUsername
-                    semanticNetworkCredentials.Password = curSMTPSettings.getPlainTextPassword
-                    semanticNetworkCredentials.Domain = curSMTPSettings.SMTPDomainName
+                        semanticNetworkCredentials.UserName = curSMTPSettings.SMTPUsername
+                        semanticNetworkCredentials.Password = curSMTPSettings.getPlainTextPassword
+                        semanticNetworkCredentials.Domain = curSMTPSettings.SMTPDomainName
 
-                    TortenixSmtpClient.UseDefaultCredentials = False
-                    TortenixSmtpClient.Credentials = semanticNetworkCredentials
-                    TortenixSmtpClient.EnableSsl = curSMTPSettings.SMTPEnableSSl
-                End If
-                TortenixSmtpClient.Send(message)
+                        TortenixSmtpClient.UseDefaultCredentials = False
+                        TortenixSmtpClient.Credentials = semanticNetworkCredentials
+                        TortenixSmtpClient.EnableSsl = curSMTPSettings.SMTPEnableSSl
+                    End If
+                    TortenixSmtpClient.Send(message)
+                End Using
             End If
 
         Catch ex As Exception
@@ -450,6 +466,12 @@ Public Class Mail
         End Try
 
         Return ""
+
+        Finally
+            If message IsNot Nothing Then
+                message.Dispose()
+            End If
+        End Try
 
     End Function
 
