@@ -43,7 +43,7 @@ Public Class ODBCManager
     ''' </summary>
     ''' <returns>Array of type ODBCDriver which represent the ODBC Drivers found on in the system</returns>
     ''' <remarks>If no drivers are found, a Nothing reference is returned</remarks>
-    Public Function GetODBCDrivers() As ODBCDriver()
+    Public Shared Function GetODBCDrivers() As ODBCDriver()
         Dim drivers As New ArrayList()
         Dim driversKey As RegistryKey
 
@@ -202,8 +202,10 @@ Public Class ODBCManager
 
         DSNListKey = OpenComplexSubKey(baseKey, DSN_LOC_IN_REGISTRY, False)
         If DSNListKey IsNot Nothing Then
-            technicalName = DSNListKey.GetValue(dsnName).ToString()
+            Dim listValue As Object = DSNListKey.GetValue(dsnName)
             DSNListKey.Close()
+            If listValue Is Nothing Then Return Nothing
+            technicalName = listValue.ToString()
         End If
 
         DSNKey = OpenComplexSubKey(baseKey, ODBC_INI_LOC_IN_REGISTRY & dsnName, False)
@@ -264,7 +266,11 @@ Public Class ODBCManager
                 subKeyString = complexKeyStr.Substring(currentIndex)
             End If
 
-            If Not subKeyString.Equals(System.String.Empty) Then currentKey = currentKey.OpenSubKey(subKeyString, writable)
+            If Not subKeyString.Equals(System.String.Empty) Then
+                Dim nextKey As RegistryKey = currentKey.OpenSubKey(subKeyString, writable)
+                If currentKey IsNot baseKey Then currentKey.Close()
+                currentKey = nextKey
+            End If
             If currentKey Is Nothing Then Return Nothing
         Loop Until slashIndex = -1 'Until we've reached the end of the complex key
         ' return the key
