@@ -224,6 +224,8 @@ Public Class PadlockExtender
                         gx.DrawImage(My.Resources.PadlockOpen24, p)
                     End If
                 Catch ex As Exception
+                Finally
+                    gx.Dispose()
                 End Try
 
             End If
