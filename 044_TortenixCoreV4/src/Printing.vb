@@ -92,13 +92,19 @@ Public Class ZebraPrint
     ''' the writer was never created. EndWrite therefore needs a prior StartWrite call.
     ''' </summary>
     Public Sub EndWrite()
-        If Not (_fileWriter Is Nothing) Then
-            _fileWriter.Flush()
-            _fileWriter.Close()
-            _outFile.Close()
-        End If
-        _SafeFileHandle.Close()
-        _SafeFileHandle.Dispose()
+        Try
+            If Not (_fileWriter Is Nothing) Then
+                Try
+                    _fileWriter.Flush()
+                    _fileWriter.Close()
+                Finally
+                    _outFile.Close()
+                End Try
+            End If
+        Finally
+            _SafeFileHandle.Close()
+            _SafeFileHandle.Dispose()
+        End Try
     End Sub
     ''' <summary>
     ''' N starts a fresh label and must come first. D15 and S1 set density and speed. P1 must come
@@ -292,9 +298,10 @@ Public Class RawPrinter
         DocInfo.DataType = Nothing
         DocInfo.OutputFile = Nothing
 
-        ' Return values go into x and are not inspected. Every step still runs after a failed
-        ' open, and nothing reports failure to the caller.
+        ' Return values go into x. A failed open is reported to the caller as an exception; the
+        ' later steps are not inspected.
         x = OpenPrinter(printerNameAsDescribedByPrintManager, hPrinter, 0)
+        If (x And &HFFFFFFFFL) = 0 Then Throw New System.ComponentModel.Win32Exception(Marshal.GetLastWin32Error())
         ' Level 1 tells the spooler that DocInfo has the three-field layout.
         x = StartDocPrinter(hPrinter, 1, DocInfo)
         x = StartPagePrinter(hPrinter)
@@ -438,9 +445,15 @@ Public Class RawPrinter2
         DocInfo.printerDocumentDataType = "RAW"
         If debugMode Then MsgBox(String.Format("Opening Printer with Name:{0}", printerNameAsDescribedByPrintManager))
         x = OpenPrinter(printerNameAsDescribedByPrintManager, hPrinter, 0)
+        If (x And &HFFFFFFFFL) = 0 Then Throw New System.ComponentModel.Win32Exception(Marshal.GetLastWin32Error())
 
         If debugMode Then MsgBox("Printer Opened, Starting Doc Printer")
         x = StartDocPrinter(hPrinter, 1, DocInfo)
+        If (x And &HFFFFFFFFL) = 0 Then
+            Dim err As Integer = Marshal.GetLastWin32Error()
+            ClosePrinter(hPrinter)
+            Throw New System.ComponentModel.Win32Exception(err)
+        End If
         If debugMode Then MsgBox("Doc Printer Started, Starting Page Printer")
         x = StartPagePrinter(hPrinter)
         If debugMode Then MsgBox("Page Printer Started, Writing to Printer")
