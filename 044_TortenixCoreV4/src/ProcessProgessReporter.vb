@@ -96,7 +96,7 @@ Public Class ProcessProgessReporter
         ElseIf m_dSetProgressValue IsNot Nothing AndAlso m_dSetProgressMaximum IsNot Nothing Then
             'MAKE use of progressvalue and progressmaximum to represent the percentage as we can
             m_dSetProgressMaximum.DynamicInvoke(New Object() {100}) '100%
-            m_dSetProgressValue.DynamicInvoke(New Object() {ProgressPercentage}) 'Set the current percentage
+            m_dSetProgressValue.DynamicInvoke(New Object() {CInt(ProgressPercentage * 100)}) 'Set the current percentage
         End If
     End Sub
 
