@@ -97,7 +97,7 @@ Public Class RTFtoHTML
             strOut &= "normal "
         End If
 
-        strOut &= fnt.SizeInPoints & "pt" & "/normal "
+        strOut &= fnt.SizeInPoints.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt" & "/normal "
         strOut &= fnt.FontFamily.Name
 
         Return strOut
@@ -130,12 +130,12 @@ Public Class RTFtoHTML
                 _rtfSource.SelectionFont = New Font("Arial", 12)
             End If
 
-            ' Fonts are compared by hash code rather than by reference, because each selection
+            ' Fonts are compared by value rather than by reference, because each selection
             ' returns a new Font object.
             If Not (i <> 0 AndAlso
                     _rtfSource.SelectionColor = lastColor AndAlso
                     lastBack = _rtfSource.SelectionBackColor AndAlso
-                    lastFont.GetHashCode() = _rtfSource.SelectionFont.GetHashCode()) OrElse
+                    lastFont.Equals(_rtfSource.SelectionFont)) OrElse
                 lastAlign <> _rtfSource.SelectionAlignment Then
 
                 If i <> 0 Then
@@ -156,11 +156,14 @@ Public Class RTFtoHTML
 
             End If
 
-            strOut &= _rtfSource.Text.Substring(i, 1)
+            ' Each half of a surrogate pair is kept as it is; encoding it alone would turn it into U+FFFD.
+            strOut &= If(Char.IsSurrogate(_rtfSource.Text, i), _rtfSource.Text.Substring(i, 1), System.Net.WebUtility.HtmlEncode(_rtfSource.Text.Substring(i, 1)))
 
         Next
 
-        strOut &= "</span>"
+        If _rtfSource.Text.Length > 0 Then
+            strOut &= "</span>"
+        End If
 
         strOut &= "</div>"
 
