@@ -33,11 +33,11 @@ Public Class RibbonExtender
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
-            If disposing AndAlso components IsNot Nothing Then
-                If Not (ParentToolbarManager Is Nothing) Then
-                    ParentToolbarManager.Ribbon.Tabs.RemoveAt(1)
+            If disposing Then
+                If Not (ParentToolbarManager Is Nothing) AndAlso ParentToolbarManager.Ribbon.Tabs.Exists("Help") Then
+                    ParentToolbarManager.Ribbon.Tabs.Remove(ParentToolbarManager.Ribbon.Tabs("Help"))
                 End If
-                components.Dispose()
+                If components IsNot Nothing Then components.Dispose()
             End If
 
         Finally
@@ -134,7 +134,7 @@ Public Class RibbonExtender
         CType(vOnTheWebButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Normal
 
         Dim vGettingStartedButtonTool As UltraWinToolbars.ButtonTool
-        vGettingStartedButtonTool = GetTool(vAssistanceGroup, "StartupHelp", "Getting Started", GetType(UltraWinToolbars.ButtonTool), "Getting Started", My.Resources.Allowance32, My.Resources.GettingStarted16)
+        vGettingStartedButtonTool = GetTool(vAssistanceGroup, "StartupHelp", "Getting Started", GetType(UltraWinToolbars.ButtonTool), "Getting Started", My.Resources.GettingStarted16, My.Resources.GettingStarted16)
         CType(vGettingStartedButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Normal
 
         ExtendedCoreHelp = True
@@ -208,7 +208,7 @@ Public Class RibbonExtender
         CType(vOnTheWebButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Normal
 
         Dim vGettingStartedButtonTool As UltraWinToolbars.ButtonTool
-        vGettingStartedButtonTool = GetTool(vAssistanceGroup, "StartupHelp", "Getting Started", GetType(UltraWinToolbars.ButtonTool), "Getting Started", My.Resources.Allowance32, My.Resources.GettingStarted16)
+        vGettingStartedButtonTool = GetTool(vAssistanceGroup, "StartupHelp", "Getting Started", GetType(UltraWinToolbars.ButtonTool), "Getting Started", My.Resources.GettingStarted16, My.Resources.GettingStarted16)
         CType(vGettingStartedButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Normal
 
         Dim vSupportTicketButtonTool As UltraWinToolbars.ButtonTool
@@ -367,15 +367,17 @@ Public Class RibbonExtender
                         My.Computer.Audio.Play(ManifestStream, AudioPlayMode.Background)
 
                         ' Alt+PrintScreen puts a picture of the active window on the clipboard.
-                        ' The DoEvents calls give the keystroke time to be processed before the
-                        ' clipboard is read. If it has not been processed yet, the clipboard may
-                        ' hold older data or no bitmap.
-                        System.Windows.Forms.SendKeys.Send("%{PRTSC}")
+                        ' The clipboard is cleared first and SendWait waits for the keystroke to be
+                        ' processed before the clipboard is read. If the picture is still not there,
+                        ' the clipboard holds no bitmap rather than older data.
+                        Clipboard.Clear()
+                        System.Windows.Forms.SendKeys.SendWait("%{PRTSC}")
                         Application.DoEvents()
                         Dim objImg As IDataObject = Clipboard.GetDataObject
                         Application.DoEvents()
                         ' This is kept in a field because OnPrintScreen reads it from the
                         ' PrintPage event. Each capture replaces the previous one.
+                        If ImgScreen IsNot Nothing Then ImgScreen.Dispose()
                         ImgScreen = objImg.GetData(DataFormats.Bitmap)
                         Dim pd As New System.Drawing.Printing.PrintDocument
 
@@ -384,6 +386,7 @@ Public Class RibbonExtender
                         If ImgScreen Is Nothing Then
                             MsgBox("Screen Capture Error")
                         Else
+                            pd.DefaultPageSettings.Landscape = ImgScreen.Width > ImgScreen.Height
                             pd.Print()
                         End If
 
@@ -398,7 +401,8 @@ Public Class RibbonExtender
                     Try
                         Dim ManifestStream As System.IO.UnmanagedMemoryStream = My.Resources.ResourceManager.GetStream("Camera")
                         My.Computer.Audio.Play(ManifestStream, AudioPlayMode.Background)
-                        System.Windows.Forms.SendKeys.Send("%{PRTSC}")
+                        Clipboard.Clear()
+                        System.Windows.Forms.SendKeys.SendWait("%{PRTSC}")
 
                         Application.DoEvents()
 
@@ -406,6 +410,7 @@ Public Class RibbonExtender
                         Application.DoEvents()
                         ' If the clipboard holds no bitmap, ImgScreen is Nothing and the Save
                         ' below throws. The Catch then reports it.
+                        If ImgScreen IsNot Nothing Then ImgScreen.Dispose()
                         ImgScreen = objImg.GetData(DataFormats.Bitmap)
                         Application.DoEvents()
 
@@ -415,7 +420,7 @@ Public Class RibbonExtender
                         FileDialog.Filter = "*.bmp|*.bmp"
                         Dim vResult As DialogResult = FileDialog.ShowDialog
                         If vResult = Windows.Forms.DialogResult.OK Then
-                            ImgScreen.Save(FileDialog.FileName)
+                            ImgScreen.Save(FileDialog.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
                             CoreFunctions.ShowMessage("Image Saved", "Capture")
                         End If
 
@@ -428,11 +433,13 @@ Public Class RibbonExtender
                     Try
                         Dim ManifestStream As System.IO.UnmanagedMemoryStream = My.Resources.ResourceManager.GetStream("Camera")
                         My.Computer.Audio.Play(ManifestStream, AudioPlayMode.Background)
-                        System.Windows.Forms.SendKeys.Send("%{PRTSC}")
+                        Clipboard.Clear()
+                        System.Windows.Forms.SendKeys.SendWait("%{PRTSC}")
 
                         Application.DoEvents()
                         Dim objImg As IDataObject = Clipboard.GetDataObject
                         Application.DoEvents()
+                        If ImgScreen IsNot Nothing Then ImgScreen.Dispose()
                         ImgScreen = objImg.GetData(DataFormats.Bitmap)
                         Application.DoEvents()
 
@@ -454,7 +461,7 @@ Public Class RibbonExtender
 
     ''' <summary>
     ''' This draws the captured image with a 40-unit margin at the left and top. It shrinks the
-    ''' image to fit the page width less 80, and never enlarges it. Example: a page 850 wide and an
+    ''' image to fit the page width and height less 80, and never enlarges it. Example: a page 850 wide and an
     ''' image 1920 wide give scale = (850 - 80) / 1920 ≈ 0.401, so the image is drawn about 770
     ''' wide.
     ''' </summary>
@@ -467,6 +474,10 @@ Public Class RibbonExtender
 
         If ImgScreen.Width > (ev.PageBounds.Width - 80) Then
             scale = CDec((ev.PageBounds.Width - 80) / ImgScreen.Width)
+        End If
+
+        If scale * ImgScreen.Height > (ev.PageBounds.Height - 80) Then
+            scale = CDec((ev.PageBounds.Height - 80) / ImgScreen.Height)
         End If
 
         ev.Graphics.DrawImage(ImgScreen, Convert.ToSingle(40), Convert.ToSingle(40), Convert.ToSingle(scale * ImgScreen.Width), Convert.ToSingle(scale * ImgScreen.Height))
