@@ -68,7 +68,7 @@ Public Class SMS
                     If curSendSMSStruct.LocalMessageId = curSMSResult.LocalMessageID Then
                         curSMSResult.OriginatingContactID = curSendSMSStruct.OriginatingContactID
                         curSMSResult.RecipientID = curSendSMSStruct.RecipientID
-                        curSMSResult.TelNo = curSendSMSStruct.TelNo
+                        curSMSResult.TelNo = curSendSMSStruct.TelNo.Replace(" ", "")
                         Exit For
                     End If
 
