@@ -20,7 +20,7 @@ Public Class SMSLog
         Dim UpdateContext As New UpdateContext(CurrenttblUser.UserID, "")
 
         Using logClient As New SMSLog(Me.ConnectionKey)
-            Return logClient.GetSMSLog(UpdateContext, Fromdate, Todate)
+            Return logClient.GetSMSLog(UpdateContext, UserContactID, Fromdate, Todate)
         End Using
 
     End Function
