@@ -54,13 +54,13 @@ Public Class Search
         Reader = XmlReader.Create(ContentsMS, xmlSets)
 
         Reader.MoveToContent()
-        While Reader.Read()
+        Do
             ' Only elements named contents, in any case, are searched; the contents element itself
             ' is not scored.
-            If Reader.Name.ToLower = "contents" Then
+            If Reader.NodeType = XmlNodeType.Element AndAlso Reader.Name.ToLower = "contents" Then
                 ReadXMLNode(Reader.ReadSubtree, KeyWords)
             End If
-        End While
+        Loop While Reader.Read()
 
         If tbResults.Rows.Count Then
             Dim dv As New DataView(tbResults, "", "NoOfKeyWords desc", DataViewRowState.CurrentRows)
