@@ -239,9 +239,22 @@ Public Class StyleManager
     ''' </summary>
     Public Shared Function Icon() As Icon
 
-        Return Drawing.Icon.FromHandle(New Bitmap(StyleManager.GetImage("Logo32")).GetHicon())
+        Using src As Image = StyleManager.GetImage("Logo32")
+            Using bmp As New Bitmap(src)
+                Dim hIcon As IntPtr = bmp.GetHicon()
+                Try
+                    Using tmp As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
+                        Return CType(tmp.Clone(), Drawing.Icon)
+                    End Using
+                Finally
+                    If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+                End Try
+            End Using
+        End Using
 
     End Function
+
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
     ''' <summary>
     ''' Needs CurrenttblUser set. Unlike GetImage, these colour helpers have no fallback when it is
