@@ -80,11 +80,12 @@ Public Class ColorPicker
 
     Private Sub txtColorHex_ValueChanged(sender As Object, e As System.EventArgs)
         ' Nine characters are '#' plus AARRGGBB. For example, "#FF336699" parses to a negative
-        ' Integer, which FromArgb takes bit for bit. Non-hex text makes Integer.Parse throw.
+        ' Integer, which FromArgb takes bit for bit. Non-hex text is ignored.
         If txtColorHex.Text.Length = 9 Then
             Dim Number As Integer = 0
-            Number = Integer.Parse(Me.txtColorHex.Text.Substring(1, Me.txtColorHex.Text.Length - 1), Globalization.NumberStyles.HexNumber)
-            Me.Value = Color.FromArgb(Number)
+            If Integer.TryParse(Me.txtColorHex.Text.Substring(1, Me.txtColorHex.Text.Length - 1), Globalization.NumberStyles.HexNumber, Globalization.NumberFormatInfo.CurrentInfo, Number) Then
+                Me.Value = Color.FromArgb(Number)
+            End If
         End If
     End Sub
 
@@ -141,7 +142,7 @@ Public Class ColorPicker
         p.Add(New Point(pnlColorSwatch.Width - 4, pnlColorSwatch.Height - 9))
         p.Add(New Point(pnlColorSwatch.Width - 8, pnlColorSwatch.Height - 3))
 
-        pnlColorSwatch.CreateGraphics().FillPolygon(Brushes.DarkBlue, p.ToArray)
+        e.Graphics.FillPolygon(Brushes.DarkBlue, p.ToArray)
     End Sub
 
 End Class
