@@ -134,8 +134,8 @@ Public Class TortenixHTML
 
         ' Add any initialization after the InitializeComponent() call.
         WebBrowser1.DocumentText = "<html><body></body></html>"
-        ' The DOM is read immediately after DocumentText is assigned, and every later doc call
-        ' relies on this captured interface.
+        ' The DOM is read immediately after DocumentText is assigned; DocumentCompleted takes it
+        ' again from each new document.
         doc = TryCast(WebBrowser1.Document.DomDocument, mshtml.IHTMLDocument2)
         doc.designMode = "On"
 
@@ -263,17 +263,19 @@ Public Class TortenixHTML
 
                     Case m_Suffix & "FontColor"
                         isProcessingTool = True
-                        If Me.ColorDialog1.ShowDialog() <> DialogResult.Cancel Then Me.WebBrowser1.Document.ExecCommand("FORECOLOR", False, Me.ColorDialog1.Color)
+                        If Me.ColorDialog1.ShowDialog() <> DialogResult.Cancel Then
+                            Me.WebBrowser1.Document.ExecCommand("FORECOLOR", False, String.Format("#{0:X2}{1:X2}{2:X2}", Me.ColorDialog1.Color.R, Me.ColorDialog1.Color.G, Me.ColorDialog1.Color.B))
+                            Me.Modified = True
+                            Call SetMenuTools()
+                        End If
                         isProcessingTool = False
-                        Me.Modified = True
-                        Call SetMenuTools()
                         Return True
 
                     Case m_Suffix & "Font"
                         isProcessingTool = True
                         If Me.FontDialog1.ShowDialog() = DialogResult.OK Then
                             Me.WebBrowser1.Document.ExecCommand("FontName", False, Me.FontDialog1.Font.FontFamily.Name)
-                            Me.WebBrowser1.Document.ExecCommand("FontSize", False, Me.FontDialog1.Font.Size)
+                            Me.WebBrowser1.Document.ExecCommand("FontSize", False, PointsToSizeStep(Me.FontDialog1.Font.SizeInPoints))
                             Me.Modified = True
                             Call Me.SetMenuTools()
                         End If
@@ -414,7 +416,7 @@ Public Class TortenixHTML
         End If
 
         ' The prefix test compares the first Suffix length plus 6 characters; both "Field_" and
-        ' "Abbrv-" are 6 long. Data-field keys are built as "Field_" plus the column name.
+        ' "Abbrv-" are 6 long. Data-field keys are built as the suffix, "Field_" and the column name.
         If Mid(e.Tool.Key, 1, m_Suffix.Length + 6) = m_Suffix & "Field_" Then
             ' The caption braces are stripped and added back: "{Name}" becomes "Name", then
             ' "{Name}" again.
@@ -490,6 +492,15 @@ Public Class TortenixHTML
 
         End If
 
+        ' Navigation creates a new document, so the interface and handlers are taken from it.
+        doc = TryCast(WebBrowser1.Document.DomDocument, mshtml.IHTMLDocument2)
+        RemoveHandler WebBrowser1.Document.ContextMenuShowing, AddressOf Document_ContextMenuShowing
+        RemoveHandler WebBrowser1.Document.MouseDown, AddressOf Document_MouseDown
+        RemoveHandler WebBrowser1.Document.MouseUp, AddressOf Document_MouseUp
+        AddHandler WebBrowser1.Document.ContextMenuShowing, AddressOf Document_ContextMenuShowing
+        AddHandler WebBrowser1.Document.MouseDown, AddressOf Document_MouseDown
+        AddHandler WebBrowser1.Document.MouseUp, AddressOf Document_MouseUp
+        BodyHandlersDefined = False
         ' Writing resets the document, so design mode is switched on again afterwards.
         WebBrowser1.Document.Write(newHTML)
         doc.designMode = "On"
@@ -505,8 +516,8 @@ Public Class TortenixHTML
         If WebBrowser1.Document Is Nothing = False Then
             If WebBrowser1.Document.Body Is Nothing = False Then
                 WebBrowser1.Document.Body.Focus()
-                ' The double-click handler and contentEditable are attached once per control
-                ' lifetime, on the first focus with a body present.
+                ' The double-click handler and contentEditable are attached once per loaded
+                ' document, on the first focus with a body present.
                 If BodyHandlersDefined = False Then
                     WebBrowser1.Document.Body.SetAttribute("contentEditable", "true")
                     WebBrowser1.Document.Body.AttachEventHandler("ondblclick", AddressOf Me.Document_DoubleClick)
@@ -815,10 +826,10 @@ Public Class TortenixHTML
                     Dim ctlFontSize As ComboBoxTool = ParentHTMLRibbonTab.Ribbon.ToolbarsManager.Tools(m_Suffix & "FontSize")
                     Dim ctlFontName As ComboBoxTool = ParentHTMLRibbonTab.Ribbon.ToolbarsManager.Tools(m_Suffix & "Font")
 
-                    ' The font name is mapped only when the computed size text contains "a". The
+                    ' The font name is mapped only when a computed family is present. The
                     ' mapping uses the family's first letter, with Times New Roman as the
                     ' fallback.
-                    If e2.currentStyle.fontSize.ToString.Contains("a") Then
+                    If Not e2.currentStyle.fontFamily Is Nothing Then
                         Select Case Mid(e2.currentStyle.fontFamily.ToString(), 1, 1)
                             Case "A"
                                 ctlFontName.Value = "Arial"
@@ -890,7 +901,7 @@ Public Class TortenixHTML
         DirectCast(ParentHTMLRibbonTab.Ribbon.ToolbarsManager.Tools(m_Suffix & "UnDo"), ButtonTool).SharedProps.Enabled = doc.queryCommandEnabled("Undo")
         DirectCast(ParentHTMLRibbonTab.Ribbon.ToolbarsManager.Tools(m_Suffix & "ReDo"), ButtonTool).SharedProps.Enabled = doc.queryCommandEnabled("ReDo")
         DirectCast(ParentHTMLRibbonTab.Ribbon.ToolbarsManager.Tools(m_Suffix & "Cut"), ButtonTool).SharedProps.Enabled = doc.queryCommandEnabled("Cut")
-        DirectCast(ParentHTMLRibbonTab.Ribbon.ToolbarsManager.Tools(m_Suffix & "Copy"), ButtonTool).SharedProps.Enabled = doc.queryCommandEnabled("Cut")
+        DirectCast(ParentHTMLRibbonTab.Ribbon.ToolbarsManager.Tools(m_Suffix & "Copy"), ButtonTool).SharedProps.Enabled = doc.queryCommandEnabled("Copy")
         DirectCast(ParentHTMLRibbonTab.Ribbon.ToolbarsManager.Tools(m_Suffix & "Paste"), ButtonTool).SharedProps.Enabled = doc.queryCommandEnabled("Paste")
 
     End Sub
@@ -909,6 +920,25 @@ Public Class TortenixHTML
         Next
         FontSize.SelectedIndex = 0
     End Sub
+
+    Private Shared Function PointsToSizeStep(ByVal points As Single) As Integer
+        Select Case points
+            Case Is <= 8
+                Return 1
+            Case Is <= 10
+                Return 2
+            Case Is <= 12
+                Return 3
+            Case Is <= 18
+                Return 4
+            Case Is <= 24
+                Return 5
+            Case Is <= 36
+                Return 6
+            Case Else
+                Return 7
+        End Select
+    End Function
 
     Private Sub SetupFontComboBox()
         Dim FontNames As ComboBoxTool = ParentHTMLRibbonTab.Ribbon.ToolbarsManager.Tools(m_Suffix & "Font")
@@ -939,7 +969,10 @@ Public Class TortenixHTML
             Not (doc.body.style Is Nothing) AndAlso _
             Not (doc.body.style.backgroundColor Is Nothing) Then
 
-                Return ConvertToColor(doc.body.style.backgroundColor.ToString)
+                Dim bg As String = doc.body.style.backgroundColor.ToString
+                If bg.StartsWith("#") Then Return ConvertToColor(bg)
+                Dim named As Color = Color.FromName(bg)
+                If named.IsKnownColor Then Return named
 
             End If
 
@@ -1221,7 +1254,7 @@ Public Class TortenixHTML
                 ' Find the text.
                 Dim txt As mshtml.IHTMLTxtRange
                 Dim selection As mshtml.IHTMLSelectionObject = document.selection
-                If Not (selection Is Nothing) Then
+                If Not (selection Is Nothing) AndAlso TypeOf selection.createRange() Is mshtml.IHTMLTxtRange Then
                     txt = TryCast(selection.createRange(), mshtml.IHTMLTxtRange)
 
                     ' If the selection is collapsed then start
@@ -1397,7 +1430,7 @@ Public Class TortenixHTML
     End Sub
 
     ''' <summary>
-    ''' Needs BuildRibbon first. Each column becomes a tool keyed "Field_" plus its name, captioned
+    ''' Needs BuildRibbon first. Each column becomes a tool keyed the suffix, "Field_" and its name, captioned
     ''' in braces. An empty table only reveals the Fields group.
     ''' </summary>
     Public Sub BuildDataFieldMenus(ByVal DataTable As DataTable)
@@ -1407,7 +1440,7 @@ Public Class TortenixHTML
 
         For Each dc As DataColumn In DataTable.Columns
 
-            CL = New ButtonTool("Field_" & dc.ColumnName)
+            CL = New ButtonTool(m_Suffix & "Field_" & dc.ColumnName)
             CL.SharedProps.Caption = "{" & dc.ColumnName & "}"
             Me.ParentHTMLRibbonTab.Ribbon.ToolbarsManager.Tools.Add(CL)
             CType(Me.ParentHTMLRibbonTab.Ribbon.ToolbarsManager.Tools(m_Suffix & "InsertDataField"), PopupMenuTool).Tools.AddTool(CL.Key)
@@ -1447,7 +1480,7 @@ Public Class TortenixHTML
     End Sub
 
     Private Sub Document_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim txt As mshtml.IHTMLTxtRange = doc.selection.createRange()
+        Dim txt As mshtml.IHTMLTxtRange = TryCast(doc.selection.createRange(), mshtml.IHTMLTxtRange)
         If Not txt Is Nothing Then
             Dim selection As mshtml.IHTMLTxtRange = txt
             ' Widens the selection to whole words on both sides of the double-clicked point.
