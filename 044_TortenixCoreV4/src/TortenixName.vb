@@ -67,6 +67,7 @@ Public Class TortenixName
             m_UseExternalLookup = value
             If m_UseExternalLookup = True Then
                 If m_PupilDOBRequiredForExternalLookup = True Then
+                    btnExternalLookup.Visible = True
                     Me.Width = 416
                     btnExternalLookup.Left = 387
                     lblDOB.Visible = True
@@ -94,6 +95,7 @@ Public Class TortenixName
             m_PupilDOBRequiredForExternalLookup = value
             If m_UseExternalLookup = True Then
                 If m_PupilDOBRequiredForExternalLookup = True Then
+                    btnExternalLookup.Visible = True
                     Me.Width = 416
                     btnExternalLookup.Left = 387
                     lblDOB.Visible = True
@@ -157,7 +159,7 @@ Public Class TortenixName
         Get
             If Individual = True Then
                 Dim myTxt As String = ""
-                If UseTitle = True Then
+                If UseTitle = True AndAlso Title <> "" Then
                     myTxt = myTxt & Title & " "
                 End If
                 If FirstName <> "" Then
@@ -294,6 +296,7 @@ Public Class TortenixName
                 nameForm.ShowDialog()
             End If
         End If
+        nameForm.Dispose()
     End Sub
     ''' <summary>
     ''' Marks the name as edited, so the dialog sees it as changed even when the text is untouched.
@@ -324,6 +327,7 @@ Public Class TortenixName
         FillName()
     End Sub
     Protected Overrides Sub OnCreateControl()
+        MyBase.OnCreateControl()
         Me.CreateControl()
 
         Me.Height = 22
