@@ -38,6 +38,7 @@ Public Class TortenixZip
             offset = offset + bytesread
             totalbytesread = totalbytesread + bytesread
         Loop
+        ReDim Preserve szbuff(totalbytesread - 1)
 
         zipStream.Close()
         zipStream.Dispose()
@@ -83,16 +84,22 @@ Public Class TortenixZip
             End If
         Next
         Dim zipStream As New GZipStream(sourceStream, CompressionMode.Decompress)
-        For Each helpObject As ZippedObject In index
-            If helpObject.ObjectType = ZippedObject.ZippedObjectType.File Then
-                Dim fs As System.IO.FileStream = System.IO.File.Create(resolveEntryPath(destPath, helpObject.FileName))
-                For iterator As Integer = 0 To helpObject.Length - 1
-                    fs.WriteByte(CByte(zipStream.ReadByte))
-                Next
-                fs.Close()
-            End If
-        Next
-        zipStream.Close()
+        Try
+            For Each helpObject As ZippedObject In index
+                If helpObject.ObjectType = ZippedObject.ZippedObjectType.File Then
+                    Dim fs As System.IO.FileStream = System.IO.File.Create(resolveEntryPath(destPath, helpObject.FileName))
+                    Try
+                        For iterator As Integer = 0 To helpObject.Length - 1
+                            fs.WriteByte(CByte(zipStream.ReadByte))
+                        Next
+                    Finally
+                        fs.Close()
+                    End Try
+                End If
+            Next
+        Finally
+            zipStream.Close()
+        End Try
     End Sub
 
     Private Shared Function resolveEntryPath(destPath As String, entryName As String) As String
