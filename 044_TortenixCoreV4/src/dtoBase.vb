@@ -41,7 +41,7 @@ Public MustInherit Class dtoBase
             ' subclass or as a collection is not walked here.
             If Object.ReferenceEquals(p.PropertyType, GetType(dtoBase)) Then
                 Dim o = CType(p.GetValue(dto, Nothing), dtoBase)
-                Me.MarkAllChildChanges(o)
+                If o IsNot Nothing Then Me.MarkAllChildChanges(o)
             End If
         Next
         ' The parent is marked after its children, so every child reached is Deleted before
@@ -70,18 +70,20 @@ Public MustInherit Class dtoBase
 
     Private Sub AcceptAllChildChanges(ByVal dto As dtoBase)
         For Each p In dto.GetType().GetProperties
-            If Object.ReferenceEquals(p.PropertyType.GetType().BaseType, GetType(dtoBase)) Then
+            If GetType(dtoBase).IsAssignableFrom(p.PropertyType) Then
                 Dim o = CType(p.GetValue(dto, Nothing), dtoBase)
-                Me.AcceptAllChildChanges(o)
+                If o IsNot Nothing Then Me.AcceptAllChildChanges(o)
             End If
             'This will allow for IList collections.
-            If p.PropertyType.GetType().IsGenericType Then
-                If GetType(System.Collections.IList).GetType().IsAssignableFrom(p.PropertyType.GetType) Then
+            If p.PropertyType.IsGenericType Then
+                If GetType(System.Collections.IList).IsAssignableFrom(p.PropertyType) Then
                     Dim o = CType(p.GetValue(dto, Nothing), System.Collections.IList)
-                    For Each l In o
-                        Dim ll = CType(l, dtoBase)
-                        Me.AcceptAllChildChanges(ll)
-                    Next
+                    If o IsNot Nothing Then
+                        For Each l In o
+                            Dim ll = TryCast(l, dtoBase)
+                            If ll IsNot Nothing Then Me.AcceptAllChildChanges(ll)
+                        Next
+                    End If
                 End If
             End If
         Next
