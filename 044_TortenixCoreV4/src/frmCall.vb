@@ -96,6 +96,7 @@ Public Class frmCall
 
                 Case "Hangup"
                     IPPhoneManager.Hangup(m_CurrentOIDCall)
+                    Me.CallTimer.Enabled = False
                     ' Cleared before Close, otherwise FormClosing would cancel the close.
                     CallInProgress = False
                     Me.Close()
@@ -110,6 +111,7 @@ Public Class frmCall
             End Select
         Catch ex As Exception
             lblStatus.Text = "Idle"
+            If e.Tool.Key = "Call" Then tbMain.Ribbon.Tabs("Home").Groups("Phone").Tools("Call").SharedProps.Enabled = True
             ShowErrorMessage("There is a problem accessing to IPPhone Server - Please check the IPPhone connection details", "Connect to IPPhone Server")
 
         End Try
