@@ -92,6 +92,10 @@ Public Class frmEmail
 
         SetSignature()
 
+        ' SetSignature replaces the editor content when a signature exists, so the body is pasted
+        ' back after it.
+        If CurrenttblUser.EmailSignature <> "" Then TortenixHTMLEditor.PasteHTML(Body)
+
         MyBase.Show()
     End Sub
 
@@ -246,8 +250,8 @@ Public Class frmEmail
                 For Each CommInfoItem As CommunicationInfo In CommunicationInfoList
                     If CommInfoItem.EmailAddress <> "" Then
                         DTEmails.Rows.Add(CommInfoItem.Description, i)
-                        i = i + 1
                     End If
+                    i = i + 1
                 Next
             End If
         End If
@@ -444,6 +448,7 @@ Public Class frmEmail
 
                     bImage = My.Computer.Clipboard.GetImage
                     bImage.Save(bimageStream, Imaging.ImageFormat.Jpeg)
+                    bimageStream.Position = 0
 
                     ' The limit is 2048 KB, which is 2,097,152 bytes. An image of 2,200,000 bytes
                     ' gives about 2148.4 KB and is refused.
@@ -628,6 +633,9 @@ Public Class frmEmail
             Next
 
             If Cont Then
+                For Each Opened As Attachment In MailAttachments
+                    If TypeOf Opened.ContentStream Is FileStream Then Opened.Dispose()
+                Next
                 MailAttachments = New List(Of Attachment)
             End If
 
@@ -639,6 +647,9 @@ Public Class frmEmail
         Dim Result As String = ""
 
         bret = SendMailItem(txtToEmail.Text, txtCCMail.Text, txtBCCMail.Text, m_DataRow, Result, ResolvedEmailMessage, m_ContactID, m_RecipientID, Nothing, MailAttachments.ToArray)
+        For Each Opened As Attachment In MailAttachments
+            If TypeOf Opened.ContentStream Is FileStream Then Opened.Dispose()
+        Next
 
         If bret = False Then
             Prompt(Result, "Send Mail", MessageBoxButtons.OK)
@@ -668,7 +679,7 @@ Public Class frmEmail
                         EmailAddress = dr("EmailAddress")
                     End If
                 Else
-                    EmailAddress = dr(m_DataView.Table.Columns(SelectedColOrdinal).ColumnName)
+                    EmailAddress = dr(m_DataView.Table.Columns(SelectedColOrdinal).ColumnName).ToString
                 End If
 
                 If EmailAddress = "" Then
@@ -720,6 +731,9 @@ Public Class frmEmail
                 End If
                 ' Any attachment that fails to load stops the whole batch before a single mail is
                 ' sent. There is no retry here, unlike single sends.
+                For Each Opened As Attachment In FileAttachments
+                    If Opened IsNot Nothing AndAlso TypeOf Opened.ContentStream Is FileStream Then Opened.Dispose()
+                Next
                 Exit Sub
             End Try
         Next
@@ -755,7 +769,7 @@ Public Class frmEmail
                         End If
                     End If
                 Else
-                    EmailAddress = dr(m_DataView.Table.Columns(SelectedColOrdinal).ColumnName)
+                    EmailAddress = dr(m_DataView.Table.Columns(SelectedColOrdinal).ColumnName).ToString
                     ' Without communication info, no contact or recipient IDs are recorded for the
                     ' send.
                     m_RecipientID = Nothing
@@ -779,6 +793,9 @@ Public Class frmEmail
             ' thread.
             Application.DoEvents()
 
+        Next
+        For Each Opened As Attachment In FileAttachments
+            If Opened IsNot Nothing AndAlso TypeOf Opened.ContentStream Is FileStream Then Opened.Dispose()
         Next
 
         If Success = ValidCount Then
