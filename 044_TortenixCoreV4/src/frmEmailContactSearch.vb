@@ -121,8 +121,12 @@ Public Class frmEmailContactSearch
         m_SearchText = Me.txtName.Text
 
         ' A contact type must be selected first; the combo text is used as a dictionary key, and a
-        ' value that is not a key makes Item throw.
-        Select Case DictionaryContactCategory.Item(CStr(Me.cbxContactType.Value))
+        ' value that is not a key ends the search here.
+        Dim ContactCategoryKey As Integer
+        If Not DictionaryContactCategory.TryGetValue(Convert.ToString(Me.cbxContactType.Value), ContactCategoryKey) Then
+            Exit Sub
+        End If
+        Select Case ContactCategoryKey
             ' Several choices share a category and differ only by search type, e.g. Individual
             ' Debtor sends (2, 1) and Organisation Debtor sends (2, 2). The two "All" choices send
             ' category 0 with types 3 and 4.
@@ -188,12 +192,12 @@ Public Class frmEmailContactSearch
             Me.dgContactSearch.DisplayLayout.Bands(0).Columns("ContactName").SortIndicator = Infragistics.Win.UltraWinGrid.SortIndicator.Ascending
         End If
 
-        ' Only the buttons follow the result count; the address boxes keep whatever state the
-        ' Enable properties gave them.
+        ' Only the buttons follow the result count, and a button stays off while its address box
+        ' is disabled; the address boxes keep whatever state the Enable properties gave them.
         If bsContactSearch.Count <> 0 Then
-            Me.btnTo.Enabled = True
-            Me.btnCc.Enabled = True
-            Me.btnBcc.Enabled = True
+            Me.btnTo.Enabled = Me.txtTo.Enabled
+            Me.btnCc.Enabled = Me.txtCc.Enabled
+            Me.btnBcc.Enabled = Me.txtBcc.Enabled
         Else
             Me.btnTo.Enabled = False
             Me.btnCc.Enabled = False
