@@ -75,18 +75,18 @@ Partial Public Class frmHelp
                     Me.GetHelpFileFromServerIfRequired(value, True)
 
                     ' Load Xaml file
-                    Dim XamlFile As FileStream = New FileStream(value, FileMode.Open, FileAccess.Read)
-                    ' Create a parser context for support file.
-                    Dim pc As ParserContext = New ParserContext()
-                    ' Point the base Uri to the application folder
-                    pc.BaseUri = New Uri(Path.GetDirectoryName(value) & "/")
-                    ' Load Xaml file into the ParserContext
-                    Me.FlowDocumentReader.Document = CType(XamlReader.Load(XamlFile, pc), System.Windows.Documents.FlowDocument)
-                    XamlFile.Close()
+                    Using XamlFile As FileStream = New FileStream(value, FileMode.Open, FileAccess.Read)
+                        ' Create a parser context for support file.
+                        Dim pc As ParserContext = New ParserContext()
+                        ' Point the base Uri to the application folder
+                        pc.BaseUri = New Uri(Path.GetDirectoryName(value) & "/")
+                        ' Load Xaml file into the ParserContext
+                        Me.FlowDocumentReader.Document = CType(XamlReader.Load(XamlFile, pc), System.Windows.Documents.FlowDocument)
+                    End Using
 
                     Me.FlowDocumentReader.Document.AddHandler(System.Windows.Documents.Hyperlink.RequestNavigateEvent, New RequestNavigateEventHandler(AddressOf Hyperlink_RequestNavigate))
                 Catch ex As Exception
-                    MessageBox.Show("Cannot locate " & Me.URL & " - " & ex.Message, "Display help")
+                    MessageBox.Show("Cannot locate " & value & " - " & ex.Message, "Display help")
                 End Try
                 Me.m_URL = value
             End If
@@ -198,18 +198,18 @@ Partial Public Class frmHelp
             Dim NDReader As XmlReader
             ContentsReader.MoveToContent()
 
-            Do While (ContentsReader.Read())
-                If ContentsReader.Name.ToLower = "contents" Then
+            Do
+                If ContentsReader.NodeType = XmlNodeType.Element AndAlso ContentsReader.Name.ToLower = "contents" Then
                     NDReader = ContentsReader.ReadSubtree()
                     Me.ReadContentsXMLNode(NDReader, Me.tvContents)
                 End If
 
-                If ContentsReader.Name.ToLower = "crossreference" Then
+                If ContentsReader.NodeType = XmlNodeType.Element AndAlso ContentsReader.Name.ToLower = "crossreference" Then
                     NDReader = ContentsReader.ReadSubtree()
                     Me.ReadCrossReferenceXMLNode(NDReader)
                 End If
 
-            Loop
+            Loop While ContentsReader.Read()
 
         Catch ex As Exception
             MessageBox.Show("There is a problem with the Help Contents file - " & ex.Message, "Open Contents")
@@ -218,7 +218,7 @@ Partial Public Class frmHelp
         Me.URL = IO.Path.Combine(HelpLocation, "Help.xaml")
         Me.urlHistory = New List(Of String)
         Me.urlHistory.Add(Me.URL)
-        Me.urlHistoryPoint = 1
+        Me.urlHistoryPoint = 0
 
         Me.SetForwardAndBackButtons()
 
@@ -228,7 +228,7 @@ Partial Public Class frmHelp
                     Me.URL = IO.Path.Combine(HelpLocation, CType(SectionNode.Tag, NodeInfo).URL)
                     Me.urlHistory = New List(Of String)
                     Me.urlHistory.Add(Me.URL)
-                    Me.urlHistoryPoint = 1
+                    Me.urlHistoryPoint = 0
                     Me.SetForwardAndBackButtons()
                     Exit Sub
                 End If
@@ -306,7 +306,7 @@ Partial Public Class frmHelp
                                 Me.ReadContentsAttributes(NodeInfo.NodeTypeEnum.Topic, nde, Reader)
                                 nde.LeftImages.Add(My.Resources.TopicClosed)
                             Case "subtopic"
-                                Me.ReadContentsAttributes(NodeInfo.NodeTypeEnum.Topic, nde, Reader)
+                                Me.ReadContentsAttributes(NodeInfo.NodeTypeEnum.SubTopic, nde, Reader)
                                 nde.LeftImages.Add(My.Resources.SubTopicClosed)
                         End Select
                     Catch ex As Exception
@@ -432,7 +432,7 @@ Partial Public Class frmHelp
             Case "Refresh"
                 Me.BackOrForwardButtonHit = True
 
-                Me.URL = Me.urlHistory(Me.urlHistoryPoint - 1)
+                Me.URL = Me.urlHistory(Me.urlHistoryPoint)
                 SetForwardAndBackButtons()
             Case "Home"
                 Me.URL = Me.m_BaseFolder & "\Help.xaml"
@@ -697,7 +697,7 @@ Partial Public Class frmHelp
 
     Private Sub bwImages_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
 
-        If e.Result = 1 Then
+        If e.Error Is Nothing AndAlso e.Result = 1 Then
             Me.URL = Me.m_URL
         End If
 
