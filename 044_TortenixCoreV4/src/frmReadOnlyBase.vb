@@ -117,8 +117,9 @@ Public Class frmReadOnlyBase
             Select Case e.Tool.Key
 
                 Case "AboutTortenix"
-                    Dim oform As New frmAbout
-                    oform.ShowDialog()
+                    Using oform As New frmAbout
+                        oform.ShowDialog()
+                    End Using
 
                 Case "Close"
                     Me.Close()
@@ -144,7 +145,7 @@ Public Class frmReadOnlyBase
 
     ' GET A RIBBON TAB FROM THE FORM
     Function getRibbonTab(ByVal key As String) As Infragistics.Win.UltraWinToolbars.RibbonTab
-        If tbReadOnlyBase.Ribbon.Tabs(key) IsNot Nothing Then
+        If tbReadOnlyBase.Ribbon.Tabs.Exists(key) Then
             Return tbReadOnlyBase.Ribbon.Tabs(key)
         Else
             ' Callers get Nothing back after the message and must check for it.
