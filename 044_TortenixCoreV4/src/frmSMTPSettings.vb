@@ -6,6 +6,10 @@ Public Class frmSMTPSettings
 
     Dim m_DefaultEmailAddress As String = ""
 
+    <System.Runtime.InteropServices.DllImport("user32.dll")>
+    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
+
     ''' <summary>
     ''' This must be called before the form loads, because Load reads this value.
     ''' </summary>
@@ -18,8 +22,13 @@ Public Class frmSMTPSettings
 
     Private Sub frmCredentials_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim ImageBitmap As New Bitmap(StyleManager.Logo32)
-        Me.Icon = System.Drawing.Icon.FromHandle(ImageBitmap.GetHicon)
+        Using Logo As Image = StyleManager.Logo32, ImageBitmap As New Bitmap(Logo)
+            Dim hIcon As IntPtr = ImageBitmap.GetHicon()
+            Using tempIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+                Me.Icon = CType(tempIcon.Clone(), System.Drawing.Icon)
+            End Using
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+        End Using
 
         txtReplyToEmail.Text = curSMTPSettings.SMTPUserEmail
         txtSMTPServer.Text = curSMTPSettings.SMTPServer
