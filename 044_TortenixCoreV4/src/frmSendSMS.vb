@@ -138,7 +138,7 @@ Public Class frmSendSMS
                     If Not CommInfoTest Is Nothing Then
                         For Each ci As CommunicationInfo In CommInfoTest
                             'Not Include invalid SMS & EMAIL maintenance
-                            If ci.EmailAddress <> "" Then
+                            If ci.SMSNo <> "" Then
                                 CommunicationInfoList.Add(ci)
                                 SMSListDataTable.Rows.Add(ci.Description, i)
                                 i += 1
@@ -151,7 +151,7 @@ Public Class frmSendSMS
                     If Not CommInfoTest Is Nothing Then
                         For Each ci As CommunicationInfo In CommInfoTest
                             'Not Include invalid SMS & EMAIL maintenance
-                            If ci.EmailAddress <> "" Then
+                            If ci.SMSNo <> "" Then
                                 CommunicationInfoList.Add(ci)
                                 SMSListDataTable.Rows.Add(ci.Description, i)
                                 i += 1
@@ -161,19 +161,20 @@ Public Class frmSendSMS
 
                 Next
 
-            End If
+            Else
 
-            For Each ci As CommunicationInfo In CommunicationInfoList
-                If ci.SMSNo <> "" Then
-                    SMSListDataTable.Rows.Add(ci.Description, i)
+                For Each ci As CommunicationInfo In CommunicationInfoList
+                    If ci.SMSNo <> "" Then
+                        SMSListDataTable.Rows.Add(ci.Description, i)
+                    End If
                     i += 1
-                End If
-            Next
+                Next
+            End If
         End If
 
         ' A single entry is used directly. Any other count opens the wizard, and cancelling it
         ' closes the form and returns before Show.
-        Select Case CommunicationInfoList.Count
+        Select Case If(CommunicationInfoList Is Nothing, 0, CommunicationInfoList.Count)
             Case 1
                 Me.CommunicationInfo = CommunicationInfoList(0)
             Case Else
@@ -380,7 +381,7 @@ Public Class frmSendSMS
                 Try
                     ' If there is no active row, the exception is swallowed and nothing is
                     ' deleted.
-                    Me.dgSMS.ActiveRow.ListObject.delete()
+                    Me.SMSToList.Remove(CType(Me.dgSMS.ActiveRow.ListObject, SMSTo))
                 Catch ex As Exception
                     'Deliberately hide any errors
                 End Try
