@@ -121,11 +121,11 @@ Public Class frmSendSMSWizard
                 Select Case tcWizard.SelectedTab.Key
                     Case "Welcome"
                     Case "CommunicationInfo"
-                        If dgAvailableFields.Rows.Count <> 0 And dgAvailableFields.Rows.Count <> 0 Then
+                        If dgAvailableSMS.Rows.Count <> 0 And dgAvailableFields.Rows.Count <> 0 Then
                             tcWizard.Tabs("Welcome").Selected = True
                         End If
                     Case "DatabaseFields"
-                        If dgAvailableFields.Rows.Count <> 0 And dgAvailableFields.Rows.Count <> 0 Then
+                        If dgAvailableSMS.Rows.Count <> 0 And dgAvailableFields.Rows.Count <> 0 Then
                             tcWizard.Tabs("Welcome").Selected = True
                         End If
                     Case "DatabaseNameFields"
@@ -134,7 +134,7 @@ Public Class frmSendSMSWizard
                         tcWizard.Tabs(tcWizard.SelectedTab.Index - 1).Selected = True
                     Case "Finish"
                         If rdoPreset.Checked Then
-                            If dgAvailableFields.Rows.Count = 1 Then
+                            If dgAvailableSMS.Rows.Count = 1 Then
                                 tcWizard.Tabs("Welcome").Selected = True
                             Else
                                 tcWizard.Tabs("CommunicationInfo").Selected = True
@@ -151,15 +151,15 @@ Public Class frmSendSMSWizard
                     Case "Welcome"
                         tbManager.Tools("Previous").SharedProps.Enabled = False
                     Case "CommunicationInfo"
-                        If (dgAvailableFields.Rows.Count = 0) Or (dgAvailableFields.Rows.Count = 0) Then tbManager.Tools("Previous").SharedProps.Enabled = False
+                        If (dgAvailableSMS.Rows.Count = 0) Or (dgAvailableFields.Rows.Count = 0) Then tbManager.Tools("Previous").SharedProps.Enabled = False
                     Case "DatabaseFields"
-                        If (dgAvailableFields.Rows.Count = 0) Or (dgAvailableFields.Rows.Count = 0) Then tbManager.Tools("Previous").SharedProps.Enabled = False
+                        If (dgAvailableSMS.Rows.Count = 0) Or (dgAvailableFields.Rows.Count = 0) Then tbManager.Tools("Previous").SharedProps.Enabled = False
                 End Select
             Case "Next"
                 Select Case tcWizard.SelectedTab.Key
                     Case "Welcome"
                         If rdoPreset.Checked Then
-                            If dgAvailableFields.Rows.Count = 1 Then
+                            If dgAvailableSMS.Rows.Count = 1 Then
                                 tcWizard.Tabs("Finish").Selected = True
                             Else
                                 tcWizard.Tabs("CommunicationInfo").Selected = True
