@@ -314,11 +314,19 @@ Public Class frmWordMailMerge
     Private Sub Completed()
         ' Invoke runs the update on the thread that owns the form's controls, whichever thread
         ' raised the event, and waits until it finishes.
-        Me.Invoke(New dCompleted(AddressOf DisplayCompleted))
+        Try
+            Me.Invoke(New dCompleted(AddressOf DisplayCompleted))
+        Catch ex As InvalidOperationException
+            ' The form was closed while the thread was still working; there is nothing to update.
+        End Try
     End Sub
 
     Private Sub Failed(ByVal errMsg As String)
-        Me.Invoke(New dFailed(AddressOf DisplayFailed), errMsg)
+        Try
+            Me.Invoke(New dFailed(AddressOf DisplayFailed), errMsg)
+        Catch ex As InvalidOperationException
+            ' The form was closed while the thread was still working; there is nothing to update.
+        End Try
     End Sub
 #End Region
 
