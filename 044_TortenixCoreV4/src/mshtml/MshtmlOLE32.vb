@@ -25,14 +25,14 @@ Namespace Global.mshtml
         ReadOnly Property selection As <MarshalAs(UnmanagedType.Interface)> IHTMLSelectionObject
         <DispId(1018)>
         ReadOnly Property readyState As String
-        <DispId(1060)>
+        <DispId(1059)>
         Function queryCommandEnabled(<[In], MarshalAs(UnmanagedType.BStr)> cmdID As String) As Boolean
-        <DispId(1061)>
+        <DispId(1060)>
         Function queryCommandState(<[In], MarshalAs(UnmanagedType.BStr)> cmdID As String) As Boolean
         ''' <summary>
         ''' Returned as a VARIANT whose type depends on the command, so check it before casting.
         ''' </summary>
-        <DispId(1064)>
+        <DispId(1063)>
         Function queryCommandValue(<[In], MarshalAs(UnmanagedType.BStr)> cmdID As String) As <MarshalAs(UnmanagedType.Struct)> Object
     End Interface
 
