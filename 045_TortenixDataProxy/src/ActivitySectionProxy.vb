@@ -267,6 +267,10 @@ Public Class ActivitySectionProxy
                 Reply.Success = False
                 Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                 Reply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+            Finally
+                selectCommand.Dispose()
+                updateCommand.Dispose()
+                insertCommand.Dispose()
             End Try
             Return Reply
         Else
