@@ -237,6 +237,10 @@ Public Class AssessmentProxy
             ReturnResult.Success = False
             ReturnResult.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
             ReturnResult.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SelectCommand.Dispose()
+            UpdateCommand.Dispose()
+            InsertCommand.Dispose()
         End Try
 
         Return ReturnResult
@@ -369,7 +373,10 @@ Public Class AssessmentProxy
     Public Async Function AssessmentLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKAssessmentModel))
         Dim ValidateResult As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If ValidateResult.Success = False Then
-            Return ValidateResult.ToServerReplyContext
+            Dim ErrorResult As New ServerLKModelReplyContext(Of LKAssessmentModel)
+            ErrorResult.Success = False
+            ErrorResult.ErrorContext = ValidateResult.ErrorContext
+            Return ErrorResult
         End If
 
         Dim TableName As String = "tblAssessment"
