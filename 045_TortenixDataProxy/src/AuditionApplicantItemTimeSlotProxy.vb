@@ -299,6 +299,10 @@ Public Class AuditionApplicantItemTimeSlotProxy
             reply.Success = False
             reply.ErrorContext = ProxyHelper.GetErrorContext(er2, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             reply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            checkcmd.Dispose()
+            updatecmd.Dispose()
+            insertcmd.Dispose()
         End Try
 
         Return reply
