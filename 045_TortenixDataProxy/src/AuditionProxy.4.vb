@@ -59,7 +59,7 @@ Partial Public Class AuditionProxy
         Dim _syncAudtions As New List(Of syncAuditionModel)
         _syncAudtions.Add(syncAuditionModel)
 
-        Return Await UpdateAuditionListToSyncAsync(RecordInSync, _syncAudtions, UseMasterDatabase)
+        Return Await UpdateAuditionListToSyncAsync(RecordInSync, _syncAudtions, UseMasterDatabase).ConfigureAwait(False)
     End Function
 
 #End Region
