@@ -91,7 +91,7 @@ Partial Public Class AuditionProxy
     End Function
     Public Async Function AuditionLookupItemAsync(ByVal ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKAuditionModel))
         Dim VerifyTableResult As ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
-        If VerifyTableResult.Success = False Then Return VerifyTableResult.ToServerReplyContext
+        If VerifyTableResult.Success = False Then Return New ServerLKModelReplyContext(Of LKAuditionModel) With {.Success = False, .ErrorContext = VerifyTableResult.ErrorContext}
         Dim LocalTableName As String = "tblAudition"
         If UseMasterDatabase Then LocalTableName += "Master"
         Dim ReplyContext As New ServerLKModelReplyContext(Of LKAuditionModel)
