@@ -227,6 +227,10 @@ Partial Public Class VisionObservationProxy
                     voReply.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                     voReply.ErrorContext.AdditionalInformation = "Connection String : " & oConn.Connection.ConnectionString
                     Return voReply
+                Finally
+                    editCommand.Dispose()
+                    updateCommand.Dispose()
+                    insertCommand.Dispose()
                 End Try
                 ' Runs only after normal completion; the failure paths return before it.
                 oTran.Commit()
