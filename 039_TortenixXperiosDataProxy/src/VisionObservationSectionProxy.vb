@@ -411,7 +411,7 @@ Public Class VisionObservationSectionProxy
         Return rc
     End Function
     Public Async Function GetVisionObservationSectionModelListByVisionObservationAsync(ByVal VisionObservation As Guid) As Task(Of ServerModelListReplyContext(Of VisionObservationSectionModel))
-        Dim parm As String = $"VisionObservation={VisionObservation}{ControlChars.Tab}{ControlChars.Tab}"
+        Dim parm As String = $"VisionObservation={VisionObservation}"
         Dim rc = Await GetModelListAsync(Of VisionObservationSectionModel)("VisionObservationSection/GetVisionObservationSectionModelListByVisionObservation", parm).ConfigureAwait(False)
         Return rc
     End Function
