@@ -143,7 +143,7 @@ Public Class VisionWorkflowProxy
 									ucc.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 								Else
 									ucc.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-									ucc.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+									ucc.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
 								End If
 								Await ucc.ExecuteNonQueryAsync
 							Catch ex As Exception
@@ -162,7 +162,7 @@ Public Class VisionWorkflowProxy
 									icc.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
 								Else
 									icc.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-									icc.Parameters.AddWithValue("@LastSyncDateTime", m.LastSyncDateTime)
+									icc.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", m.LastSyncDateTime))
 								End If
 								Await icc.ExecuteNonQueryAsync
 							Catch ex As Exception
