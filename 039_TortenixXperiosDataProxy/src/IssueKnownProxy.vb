@@ -162,7 +162,7 @@ Public Class IssueKnownProxy
                   oUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                 Else
                   oUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                  oUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", oModel.LastSyncDateTime)
+                  oUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{oModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                 End If
 
                 Await oUpdateCommand.ExecuteNonQueryAsync
@@ -189,7 +189,7 @@ Public Class IssueKnownProxy
                   oInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                 Else
                   oInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                  oInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", oModel.LastSyncDateTime)
+                  oInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{oModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                 End If
 
                 Await oInsertCommand.ExecuteNonQueryAsync
