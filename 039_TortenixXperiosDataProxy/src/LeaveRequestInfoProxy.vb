@@ -205,7 +205,7 @@ Public Class LeaveRequestInfoProxy
                                         cUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     Else
                                         cUpdateCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                        cUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", LeaveRequestInfoModel.LastSyncDateTime)
+                                        cUpdateCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{LeaveRequestInfoModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                     End If
                                     Try
                                         Await cUpdateCommand.ExecuteNonQueryAsync()
@@ -241,7 +241,7 @@ Public Class LeaveRequestInfoProxy
                                         cInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                                     Else
                                         cInsertCommand.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                        cInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", LeaveRequestInfoModel.LastSyncDateTime)
+                                        cInsertCommand.Parameters.AddWithValue("@LastSyncDateTime", $"{LeaveRequestInfoModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                                     End If
                                     Try
                                         Await cInsertCommand.ExecuteNonQueryAsync()
