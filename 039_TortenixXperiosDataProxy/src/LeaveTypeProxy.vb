@@ -180,7 +180,7 @@ Partial Public Class LeaveTypeProxy
                             Updatecmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                         Else
                             Updatecmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                            Updatecmd.Parameters.AddWithValue("@LastSyncDateTime", lt.LastSyncDateTime)
+                            Updatecmd.Parameters.AddWithValue("@LastSyncDateTime", $"{lt.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                         End If
 
                         Try
@@ -206,7 +206,7 @@ Partial Public Class LeaveTypeProxy
                             Insertcmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                         Else
                             Insertcmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                            Insertcmd.Parameters.AddWithValue("@LastSyncDateTime", lt.LastSyncDateTime)
+                            Insertcmd.Parameters.AddWithValue("@LastSyncDateTime", $"{lt.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                         End If
 
                         Try
