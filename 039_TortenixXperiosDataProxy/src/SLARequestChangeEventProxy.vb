@@ -186,7 +186,7 @@ Public Class SLARequestChangeEventProxy
                                 cmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
                             Else
                                 cmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm:ss.fff}")
-                                cmd.Parameters.AddWithValue("@LastSyncDateTime", itemModel.LastSyncDateTime)
+                                cmd.Parameters.AddWithValue("@LastSyncDateTime", $"{itemModel.LastSyncDateTime:yyyy-MM-dd HH:mm:ss.fff}")
                             End If
                             Await cmd.ExecuteNonQueryAsync()
                         Catch ex As Exception
