@@ -104,21 +104,22 @@ Public Class CoreFunctions
                                 'create struct to fill
                                 Dim fileInfo As New SHFILEINFO()
 
-                                ' Drops the first and last characters, expecting the path in
-                                ' quotes: a quoted C:\app.exe becomes C:\app.exe. A zero handle
+                                ' Removes surrounding quotes when present: a quoted C:\app.exe
+                                ' becomes C:\app.exe. A zero handle
                                 ' raises the exception below, which the Catch turns into Nothing.
-                                Dim hImg As IntPtr = SHGetFileInfo(Mid(iconPath, 2, iconPath.Length - 2), 0, fileInfo, Marshal.SizeOf(fileInfo), 256)
+                                Dim hImg As IntPtr = SHGetFileInfo(iconPath.Trim(""""c), 0, fileInfo, Marshal.SizeOf(fileInfo), 256)
                                 If hImg = IntPtr.Zero Then
                                     Throw New ApplicationException("Could not retrieve icon")
                                 End If
 
                                 'create the icon
-                                Dim ctorParams = {GetType(IntPtr)}
-                                ' The Icon constructor taking a handle is not public, so it is
+                                Dim ctorParams = {GetType(IntPtr), GetType(Boolean)}
+                                ' The Icon constructor taking a handle and ownership is not public, so it is
                                 ' located through reflection; if it cannot be found or invoked,
-                                ' the exception lands in the Catch and Nothing is returned.
+                                ' the exception lands in the Catch and Nothing is returned. The icon
+                                ' owns the shell's handle and destroys it when disposed or finalized.
                                 Dim ctor = GetType(Icon).GetConstructor(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, ctorParams, Nothing)
-                                Return CType(ctor.Invoke({fileInfo.IconHandle}), Icon)
+                                Return CType(ctor.Invoke({fileInfo.IconHandle, True}), Icon)
                             End If
                         End If
                     End If
@@ -192,7 +193,7 @@ Public Class CoreFunctions
                     'the error.
 
                     For Each tCol In tTable.Columns
-                        Console.WriteLine(tCol.ColumnName, rowErrors(i).GetColumnError(tCol))
+                        Console.WriteLine("{0}: {1}", tCol.ColumnName, rowErrors(i).GetColumnError(tCol))
                     Next tCol
 
                     'Clear the row errors
@@ -556,7 +557,7 @@ Public Class CoreFunctions
 
         Dim v_Boolean As Boolean = True
         For Each Email As String In EmailAddresses.Split(CChar(";"))
-            If Email <> "" Then
+            If Email.Trim() <> "" Then
                 v_Boolean = ValidEmail(Email.Trim())
                 If Not v_Boolean Then
                     Exit For
@@ -823,29 +824,30 @@ Public Class CoreFunctions
                         ms.Position = 0
                         ' The file extension and save format come from the MIME subtype after
                         ' "image/": "image/png" gives "png".
-                        Dim bm As Bitmap = CType(Image.FromStream(ms), Bitmap)
-                        'Save the image
-                        Dim tempFile As String = System.IO.Path.Combine(tempPath, Guid.NewGuid().ToString() & "." & Mid(match.Groups("mime").Value, 7))
-                        ' Save the image to Temp folder in selected file format
-                        Select Case Mid(match.Groups("mime").Value, 7).ToLower
-                            Case "bmp"
-                                bm.Save(tempFile, System.Drawing.Imaging.ImageFormat.Bmp)
-                            Case "emf"
-                                bm.Save(tempFile, System.Drawing.Imaging.ImageFormat.Emf)
-                            Case "gif"
-                                bm.Save(tempFile, System.Drawing.Imaging.ImageFormat.Gif)
-                            Case "jpeg", "jpg"
-                                bm.Save(tempFile, System.Drawing.Imaging.ImageFormat.Jpeg)
-                            Case "png"
-                                bm.Save(tempFile, System.Drawing.Imaging.ImageFormat.Png)
-                            Case "tiff"
-                                bm.Save(tempFile, System.Drawing.Imaging.ImageFormat.Tiff)
-                            Case Else : 'Images as files currently only allows *.bmp *.jpg *.jpeg, *.png *.emf, *.gif, *.tiff so we will leave everything else
-                        End Select
-                        ' The whole match, from "data:" to the end of the line, becomes the file
-                        ' path plus a closing quote and a space; every occurrence of that text in
-                        ' the fragment is replaced.
-                        fragment = fragment.Replace(match.Groups(0).Value, tempFile & """ ")
+                        Using bm As Bitmap = CType(Image.FromStream(ms), Bitmap)
+                            'Save the image
+                            Dim tempFile As String = System.IO.Path.Combine(tempPath, Guid.NewGuid().ToString() & "." & Mid(match.Groups("mime").Value, 7))
+                            ' Save the image to Temp folder in selected file format
+                            Select Case Mid(match.Groups("mime").Value, 7).ToLower
+                                Case "bmp"
+                                    bm.Save(tempFile, System.Drawing.Imaging.ImageFormat.Bmp)
+                                Case "emf"
+                                    bm.Save(tempFile, System.Drawing.Imaging.ImageFormat.Emf)
+                                Case "gif"
+                                    bm.Save(tempFile, System.Drawing.Imaging.ImageFormat.Gif)
+                                Case "jpeg", "jpg"
+                                    bm.Save(tempFile, System.Drawing.Imaging.ImageFormat.Jpeg)
+                                Case "png"
+                                    bm.Save(tempFile, System.Drawing.Imaging.ImageFormat.Png)
+                                Case "tiff"
+                                    bm.Save(tempFile, System.Drawing.Imaging.ImageFormat.Tiff)
+                                Case Else : 'Images as files currently only allows *.bmp *.jpg *.jpeg, *.png *.emf, *.gif, *.tiff so we will leave everything else
+                            End Select
+                            ' The whole match, from "data:" to the end of the line, becomes the file
+                            ' path followed by the characters cut from the end of the data; every
+                            ' occurrence of that text in the fragment is replaced.
+                            fragment = fragment.Replace(match.Groups(0).Value, tempFile & Mid(match.Groups("data").Value, imagedata.Length + 1))
+                        End Using
                         ms.Close()
                     End Using
                 End If
@@ -1051,7 +1053,7 @@ Public Class CoreFunctions
                     Dim NewTool As Infragistics.Win.UltraWinToolbars.ToolBase = AddTool(Prefix, OrgTool)
                     ' The copy has to be in the manager before a group can add an instance of it
                     ' by key.
-                    tbMerge.Tools.Add(NewTool)
+                    If NewTool IsNot Nothing AndAlso Not tbMerge.Tools.Exists(NewTool.Key) Then tbMerge.Tools.Add(NewTool)
                     ' Failures while placing a tool are swallowed, so a tool that fails here is in
                     ' the manager but missing from the group.
                     Try
@@ -1270,6 +1272,8 @@ Public Class CoreFunctions
         End If
 
         For Each tool As Infragistics.Win.UltraWinToolbars.ToolBase In orgPopupMenuTool.Tools
+            ' Items already in the copied menu (MergeToolbarToHomeTab fills menus first) are not added again.
+            If CType(ContainerToolBarManager.Tools(KeyName), Infragistics.Win.UltraWinToolbars.PopupMenuTool).Tools.Exists(Prefix & tool.Key) Then Continue For
             If TypeOf tool Is Infragistics.Win.UltraWinToolbars.PopupMenuTool Then
                 ' Nested menus recurse with the prefixed copy of this menu, looked up in the
                 ' manager, as their parent.
