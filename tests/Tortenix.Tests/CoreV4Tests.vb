@@ -32,4 +32,13 @@ Public Class CoreV4Tests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub CompressStream_DecompressGivesBackEveryByte()
+        Dim Data = System.Text.Encoding.UTF8.GetBytes("Term report for Year 7")
+        Dim Cs As New CompressStream
+        Dim Zipped = Cs.Compress(New IO.MemoryStream(Data))
+
+        Assert.Equal(Data, Cs.Decompress(Zipped))
+    End Sub
+
 End Class
