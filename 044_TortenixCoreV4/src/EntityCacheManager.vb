@@ -83,7 +83,7 @@ Public Class EntityCacheManager(Of T As IObjectWithChangeTracker)
     Public Sub SaveCache(CacheEntry As dtoCacheItem(Of T))
         Try
             Dim fp As String = getEntityCacheFilePath()
-            Using fs As New System.IO.FileStream(fp, System.IO.FileMode.OpenOrCreate)
+            Using fs As New System.IO.FileStream(fp, System.IO.FileMode.Create)
 
                 Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
                 bf.Serialize(fs, CacheEntry)
