@@ -245,6 +245,10 @@ Public Class AcademicYearProxy
             ret.Success = False
             ret.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod().ToString)
             ret.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            cmdCheck.Dispose()
+            cmdUpdate.Dispose()
+            cmdInsert.Dispose()
         End Try
         Return ret
     End Function
@@ -354,7 +358,7 @@ Public Class AcademicYearProxy
 
     Public Async Function AcademicYearLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKAcademicYearModel))
         Dim ValRes As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If Not ValRes.Success Then Return ValRes.ToServerReplyContext()
+        If Not ValRes.Success Then Return New ServerLKModelReplyContext(Of LKAcademicYearModel) With {.Success = False, .ErrorContext = ValRes.ErrorContext}
         Dim LookupTable As String = "tblAcademicYear" & (If(UseMasterDatabase, "Master", ""))
         Dim ret As New ServerLKModelReplyContext(Of LKAcademicYearModel)
         Using cmd As New SqliteCommand(String.Format(LookupSQL(UseMasterDatabase) & " where AcademicYear = '{0}' and " & LookupTable & ".RecordDeleted=0 ", ID.ToString), LocalDatabase.LocalDatabaseConnection)
