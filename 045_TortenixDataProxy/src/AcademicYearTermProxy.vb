@@ -322,6 +322,10 @@ Public Async Function UpdateAcademicYearTermListToSyncAsync(ByVal RecordInSync A
         rp.Success = False
         rp.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString)
         rp.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+    Finally
+        SelectCmd.Dispose()
+        UpdateCmd.Dispose()
+        InsertCmd.Dispose()
     End Try
     Return rp
     End Function
@@ -455,7 +459,7 @@ Public Async Function AcademicYearTermLookupAsync(Optional ByVal Predicate As St
 ''' </summary>
 Public Async Function AcademicYearTermLookupItemAsync(ByVal ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKAcademicYearTermModel))
     Dim rpo As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-    If rpo.Success = False Then Return rpo.ToServerReplyContext
+    If rpo.Success = False Then Return New ServerLKModelReplyContext(Of LKAcademicYearTermModel) With {.Success = False, .ErrorContext = rpo.ErrorContext}
     Dim cTable As String = "tblAcademicYearTerm"
     If UseMasterDatabase Then cTable += "Master"
     Dim rp As New ServerLKModelReplyContext(Of LKAcademicYearTermModel)
