@@ -310,6 +310,10 @@ Public Class ActivityCategoryProxy
             replyContext.Success = False
             replyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             replyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SelectCmd.Dispose()
+            UpdateCmd.Dispose()
+            InsertCmd.Dispose()
         End Try
 
         Return replyContext
@@ -503,7 +507,7 @@ Public Class ActivityCategoryProxy
         validateTableReplyContext = ValidateLocalTable(UseMasterDatabase)
 
         If validateTableReplyContext.Success = False Then
-            Return validateTableReplyContext.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKActivityCategoryModel) With {.Success = False, .ErrorContext = validateTableReplyContext.ErrorContext}
         End If
 
         Dim TableName As String = "tblActivityCategory"
