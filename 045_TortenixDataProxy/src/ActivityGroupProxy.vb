@@ -262,6 +262,10 @@ Public Class ActivityGroupProxy : Inherits TortenixBaseProxy
             sr.Success = False
             sr.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
             sr.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SelectExists.Dispose()
+            UpdateCommand.Dispose()
+            InsertCommand.Dispose()
         End Try
         Return sr
     End Function
@@ -339,6 +343,8 @@ Public Class ActivityGroupProxy : Inherits TortenixBaseProxy
                 sr.Success = False
                 sr.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                 sr.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(DeleteCommand)
+            Finally
+                DeleteCommand.Dispose()
             End Try
         Else
             Dim DeleteCommand As New SqliteCommand("Update " & TableName & " Set RecordDeleted = 1 where [ActivityGroup] In (" & i & ")", LocalDatabase.LocalDatabaseConnection) With {.CommandType = CommandType.Text}
@@ -349,6 +355,8 @@ Public Class ActivityGroupProxy : Inherits TortenixBaseProxy
                 sr.Success = False
                 sr.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                 sr.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(DeleteCommand)
+            Finally
+                DeleteCommand.Dispose()
             End Try
         End If
         Return sr
@@ -434,7 +442,7 @@ Public Class ActivityGroupProxy : Inherits TortenixBaseProxy
             End Using
             Return response
         Else
-            Return srLocal.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKActivityGroupModel) With {.Success = False, .ErrorContext = srLocal.ErrorContext}
         End If
 
     End Function
