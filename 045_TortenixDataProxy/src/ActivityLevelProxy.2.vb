@@ -138,6 +138,10 @@ Partial Public Class ActivityLevelProxy
             _Reply1.Success = False
             _Reply1.ErrorContext = GetErrorContext(_Ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             _Reply1.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SqlSelect.Dispose()
+            SqlUpdate.Dispose()
+            SqlInsert.Dispose()
         End Try
         Return _Reply1
 
@@ -282,7 +286,7 @@ Partial Public Class ActivityLevelProxy
     Public Async Function ActivityLevelLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKActivityLevelModel))
 
         Dim _ValidateReply = ValidateLocalTable(UseMasterDatabase)
-        If _ValidateReply.Success = False Then Return _ValidateReply.ToServerReplyContext
+        If _ValidateReply.Success = False Then Return New ServerLKModelReplyContext(Of LKActivityLevelModel) With {.Success = False, .ErrorContext = _ValidateReply.ErrorContext}
         Dim _Ex As Exception = Nothing
         Dim _TableName = "tblActivityLevel"
         If UseMasterDatabase = True Then _TableName &= "Master"
