@@ -499,6 +499,10 @@ Public Class ActivityPlanProxy
       ret.Success = False
       ret.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
       ret.ErrorContext.AdditionalInformation = "Data Source : " & LocalDatabase.LocalDatabaseConnection.DataSource
+    Finally
+      chkCMD.Dispose()
+      updtCMD.Dispose()
+      inscmd.Dispose()
     End Try
     Return ret
   End Function
@@ -676,7 +680,7 @@ Public Class ActivityPlanProxy
         End Try
       End Using
     Else
-      Return ValidatedReply.ToServerReplyContext
+      Return New ServerLKModelReplyContext(Of LKActivityPlanModel) With {.Success = False, .ErrorContext = ValidatedReply.ErrorContext}
     End If
   End Function
 
