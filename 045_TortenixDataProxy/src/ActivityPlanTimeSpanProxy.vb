@@ -388,6 +388,10 @@ Public Class ActivityPlanTimeSpanProxy
             oReply.Success = False
             oReply.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodInfo.GetCurrentMethod.ToString)
             oReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            cmdInsertCheck.Dispose()
+            cmdUpdate.Dispose()
+            cmdInsert.Dispose()
         End Try
         Return oReply
     End Function
@@ -542,7 +546,7 @@ Public Class ActivityPlanTimeSpanProxy
     Public Async Function ActivityPlanTimeSpanLookupItemAsync(ID As Guid,
                                                         Optional UseMasterDatabase As Boolean = False) As Task(Of Models.ServerLKModelReplyContext(Of Models.LKActivityPlanTimeSpanModel))
         Dim oReply As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
-        If oReply.Success = False Then Return oReply.ToServerReplyContext
+        If oReply.Success = False Then Return New Models.ServerLKModelReplyContext(Of Models.LKActivityPlanTimeSpanModel) With {.Success = False, .ErrorContext = oReply.ErrorContext}
         Dim TableName As String = "tblActivityPlanTimeSpan"
         If UseMasterDatabase Then TableName += "Master"
         Dim oFinalReply As New Models.ServerLKModelReplyContext(Of Models.LKActivityPlanTimeSpanModel)
