@@ -304,6 +304,10 @@ Public Class ActivityPlanTimeSpanVariationProxy
                 ' This catch handles failures outside the per-command handlers and records the
                 ' connection string.
                 res.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+            Finally
+                cmdSelect.Dispose()
+                cmdUpdate.Dispose()
+                cmdInsert.Dispose()
             End Try
             Return res
         Else
@@ -374,6 +378,8 @@ Public Class ActivityPlanTimeSpanVariationProxy
                     res.Success = False
                     res.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     res.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdDelete)
+                Finally
+                    cmdDelete.Dispose()
                 End Try
             Else
                 Dim cmdUpdate As New Microsoft.Data.Sqlite.SqliteCommand("Update " & strTableName & " Set RecordDeleted = 1 where [ActivityPlanTimeSpanVariation] In (" & strKeys & ")", LocalDatabase.LocalDatabaseConnection)
@@ -384,6 +390,8 @@ Public Class ActivityPlanTimeSpanVariationProxy
                     res.Success = False
                     res.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     res.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdUpdate)
+                Finally
+                    cmdUpdate.Dispose()
                 End Try
             End If
             Return res
@@ -460,7 +468,7 @@ Public Class ActivityPlanTimeSpanVariationProxy
             End Using
             Return res
         Else
-            Return validate.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKActivityPlanTimeSpanVariationModel) With {.Success = False, .ErrorContext = validate.ErrorContext}
         End If
     End Function
 
