@@ -410,6 +410,10 @@ Public Class ActivityPlanYearProxy
             ' This catch covers failures outside the per-command handlers, such as building
             ' parameters for a model.
             ReturnContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            checkCommand.Dispose()
+            updateCommand.Dispose()
+            insertCommand.Dispose()
         End Try
 
         Return ReturnContext
@@ -582,7 +586,7 @@ Public Class ActivityPlanYearProxy
     ''' </summary>
     Public Async Function ActivityPlanYearLookupItemAsync(ByVal ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKActivityPlanYearModel))
         Dim ValidateContext As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If Not ValidateContext.Success Then Return ValidateContext.ToServerReplyContext
+        If Not ValidateContext.Success Then Return New ServerLKModelReplyContext(Of LKActivityPlanYearModel) With {.Success = False, .ErrorContext = ValidateContext.ErrorContext}
 
         Dim TableName As String = "tblActivityPlanYear"
         If UseMasterDatabase Then TableName = TableName & "Master"
