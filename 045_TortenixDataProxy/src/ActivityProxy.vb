@@ -571,6 +571,10 @@ Public Class ActivityProxy
             rc.Success = False
             rc.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
             rc.ErrorContext.AdditionalInformation = "Data Source : " & LocalDatabase.LocalDatabaseConnection.DataSource
+        Finally
+            cmdCheckRecordExists.Dispose()
+            cmdUpdateRecord.Dispose()
+            cmdInsertRecord.Dispose()
         End Try
         Return rc
     End Function
@@ -715,7 +719,7 @@ Public Class ActivityProxy
     ''' </summary>
     Public Overloads Async Function ActivityLookupItemAsync(ByVal ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKActivityModel))
         Dim vtrc As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If vtrc.Success = False Then Return vtrc.ToServerReplyContext
+        If vtrc.Success = False Then Return New ServerLKModelReplyContext(Of LKActivityModel) With {.Success = False, .ErrorContext = vtrc.ErrorContext}
         Dim tableName As String = "tblActivity"
         If UseMasterDatabase Then tableName &= "Master"
         Dim rc As New ServerLKModelReplyContext(Of LKActivityModel)
