@@ -400,6 +400,10 @@ Public Class ActivityRateChargeProxy
             ' This catch covers failures outside the per-record handlers. The connection
             ' string is recorded to help trace which local file was used.
             reply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            UpdateSQL.Dispose()
+            InsertSQL.Dispose()
+            UpdateInsertSQL.Dispose()
         End Try
 
         Return reply
@@ -607,9 +611,7 @@ Public Class ActivityRateChargeProxy
                 End Try
             End Using
         Else
-            ' A validation failure is returned as a plain ServerReplyContext, not a lookup
-            ' reply.
-            Return ValidateReply.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKActivityRateChargeModel) With {.Success = False, .ErrorContext = ValidateReply.ErrorContext}
         End If
     End Function
 
