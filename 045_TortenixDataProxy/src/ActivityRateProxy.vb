@@ -301,6 +301,10 @@ Public Class ActivityRateProxy
       myReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
       myReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
       Return myReply
+    Finally
+      selectCmd.Dispose()
+      updateCmd.Dispose()
+      insertCmd.Dispose()
     End Try
     Return myReply
 
