@@ -328,6 +328,10 @@ Public Class AreaProxy : Inherits TortenixBaseProxy
       theResult.Success = False
       theResult.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
       theResult.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+    Finally
+      selectCmd.Dispose()
+      updateCmd.Dispose()
+      insertCmd.Dispose()
     End Try
 
     Return theResult
@@ -508,7 +512,8 @@ Public Class AreaProxy : Inherits TortenixBaseProxy
         End Try
       End Using
     Else
-      Return theConfirm.ToServerReplyContext
+      theResults.Success = False
+      theResults.ErrorContext = theConfirm.ErrorContext
 
     End If
     Return theResults
