@@ -184,6 +184,10 @@ Public Class BusinessTypeProxy
             RV.Success = False
             RV.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodInfo.GetCurrentMethod().ToString())
             RV.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SelectCMD.Dispose()
+            UpdateCMD.Dispose()
+            InsertCMD.Dispose()
         End Try
         Return RV
     End Function
@@ -291,7 +295,7 @@ Public Class BusinessTypeProxy
     Public Async Function BusinessTypeLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKBusinessTypeModel))
         Dim RV As New ServerLKModelReplyContext(Of LKBusinessTypeModel)
         Dim ValidateReply = ValidateLocalTable(UseMasterDatabase)
-        If Not ValidateReply.Success Then Return ValidateReply.ToServerReplyContext
+        If Not ValidateReply.Success Then Return New ServerLKModelReplyContext(Of LKBusinessTypeModel) With {.Success = False, .ErrorContext = ValidateReply.ErrorContext}
         Dim TableName As String = "tblBusinessType" : If UseMasterDatabase Then TableName += "Master"
         Using LookupCMD As New SqliteCommand(LookupSQL(UseMasterDatabase) & $" where BusinessType = '{ID.ToString}' and {TableName}.RecordDeleted=0 ", LocalDatabase.LocalDatabaseConnection)
             Try
