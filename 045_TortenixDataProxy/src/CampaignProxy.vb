@@ -252,6 +252,10 @@ Public Class CampaignProxy
       scrc.Success = False
       scrc.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
       scrc.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+    Finally
+      seSQL.Dispose()
+      uSQL.Dispose()
+      iSQL.Dispose()
     End Try
     Return scrc
   End Function
@@ -441,7 +445,7 @@ Public Class CampaignProxy
         End Try
       End Using
     Else
-      Return vt.ToServerReplyContext
+      Return New Models.ServerLKModelReplyContext(Of Models.LKCampaignModel) With {.Success = False, .ErrorContext = vt.ErrorContext}
     End If
 
     Return oCampaign
