@@ -250,6 +250,10 @@ Public Class CampaignStageProxy
         reply.Success = False
         reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
         reply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+      Finally
+        ExistsCommand.Dispose()
+        UpdateCommand.Dispose()
+        InsertCommand.Dispose()
       End Try
 
       Return reply
@@ -378,7 +382,7 @@ Public Class CampaignStageProxy
                                      Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKCampaignStageModel))
 
     Dim validateReply = Me.ValidateLocalTable(UseMasterDatabase)
-    If validateReply.Success = False Then Return validateReply.ToServerReplyContext
+    If validateReply.Success = False Then Return New ServerLKModelReplyContext(Of LKCampaignStageModel) With {.Success = False, .ErrorContext = validateReply.ErrorContext}
     Dim sTableName As String = "tblCampaignStage"
     If UseMasterDatabase = True Then sTableName += "Master"
 
