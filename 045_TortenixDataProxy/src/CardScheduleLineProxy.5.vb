@@ -185,6 +185,10 @@ Partial Public Class CardScheduleLineProxy
             ReplyContext.Success = False
             ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            CheckItemExistSQLCommand.Dispose()
+            UpdateSQLCommand.Dispose()
+            InsertSQLCommand.Dispose()
         End Try
 
         Return ReplyContext
