@@ -317,6 +317,10 @@ Public Class CardScheduleProxy
             response.Success = False
             response.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             response.ErrorContext.AdditionalInformation = String.Concat("Connection String : ", LocalDatabase.LocalDatabaseConnection.ConnectionString)
+        Finally
+            cmdGet.Dispose()
+            cmdUpdate.Dispose()
+            cmdInsert.Dispose()
         End Try
         Return response
     End Function
@@ -382,6 +386,8 @@ Public Class CardScheduleProxy
                 response.Success = False
                 response.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 response.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdDelete)
+            Finally
+                cmdDelete.Dispose()
             End Try
 
         Else
@@ -393,6 +399,8 @@ Public Class CardScheduleProxy
                 response.Success = False
                 response.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 response.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmdUpdate)
+            Finally
+                cmdUpdate.Dispose()
             End Try
         End If
         Return response
