@@ -322,6 +322,10 @@ Public Class CardTransactionProxy
                 SRC.Success = False
                 SRC.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod().ToString)
                 SRC.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+            Finally
+                SqlCmdSelect.Dispose()
+                SqlCmdUpdate.Dispose()
+                SqlCmdInsert.Dispose()
             End Try
         Else
             SRC.Success = False
