@@ -417,6 +417,10 @@ inner join tblContact on tblContact.ContactID=CentreID", UseMasterDatabase)
             rc.Success = False
             rc.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             rc.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            checkCommand.Dispose()
+            updateCommand.Dispose()
+            insertCommand.Dispose()
         End Try
 
         ' With an empty list nothing is written and the untouched reply is returned.
@@ -587,7 +591,7 @@ inner join tblContact on tblContact.ContactID=CentreID", UseMasterDatabase)
     Public Async Function CentreLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKCentreModel))
 
         Dim validatereply As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If Not validatereply.Success Then Return validatereply.ToServerReplyContext
+        If Not validatereply.Success Then Return New ServerLKModelReplyContext(Of LKCentreModel) With {.Success = False, .ErrorContext = validatereply.ErrorContext}
         Dim TableName As String = "tblCentre"
         If UseMasterDatabase Then TableName &= "Master"
 
