@@ -225,6 +225,10 @@ Public Class ActivityCancelReasonProxy
                 src.Success = False
                 src.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                 src.ErrorContext.AdditionalInformation = $"Connection String : {LocalDatabase.LocalDatabaseConnection.ConnectionString}"
+            Finally
+                syncSelect.Dispose()
+                syncUpdate.Dispose()
+                syncInsert.Dispose()
             End Try
             Return src
         End If
@@ -380,7 +384,7 @@ Public Class ActivityCancelReasonProxy
             End Using
             Return src
         End If
-        Return tblVer.ToServerReplyContext
+        Return New ServerLKModelReplyContext(Of LKActivityCancelReasonModel) With {.Success = False, .ErrorContext = tblVer.ErrorContext}
     End Function
 
 End Class
