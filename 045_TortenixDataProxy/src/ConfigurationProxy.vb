@@ -631,6 +631,10 @@ Public Class ConfigurationProxy
 			ReplyContext.Success = False
 			ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
 			ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+		Finally
+			CommandReader.Dispose()
+			CommandUpdate.Dispose()
+			CommandInsert.Dispose()
 		End Try
 
 
@@ -850,7 +854,7 @@ Public Class ConfigurationProxy
 		Dim LocalTableReplyContext = ValidateLocalTable(UseMasterDatabase)
 
 		If LocalTableReplyContext.Success = False Then
-			Return LocalTableReplyContext.ToServerReplyContext
+			Return New ServerLKModelReplyContext(Of LKConfigurationModel) With {.Success = False, .ErrorContext = LocalTableReplyContext.ErrorContext}
 		End If
 
 		Dim Tablename As String
