@@ -265,6 +265,10 @@ Public Class ConsentQuestionProxy
             oReply.Success = False
             oReply.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
             oReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SelectCommand.Dispose()
+            UpdateCommand.Dispose()
+            InsertCommand.Dispose()
         End Try
 
         Return oReply
@@ -419,7 +423,7 @@ sOrderBy
     Public Async Function ConsentQuestionLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKConsentQuestionModel))
         Dim LocalTableReply As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If LocalTableReply.Success = False Then
-            Return LocalTableReply.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKConsentQuestionModel) With {.Success = False, .ErrorContext = LocalTableReply.ErrorContext}
         End If
 
         Dim TableName As String
