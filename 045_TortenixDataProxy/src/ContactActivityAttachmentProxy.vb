@@ -274,6 +274,10 @@ Public Class ContactActivityAttachmentProxy
             reply.Success = False
             reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
             reply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            selectSql.Dispose()
+            updateSql.Dispose()
+            insertsql.Dispose()
         End Try
         Return reply
 
@@ -410,7 +414,7 @@ Public Class ContactActivityAttachmentProxy
     Public Async Function ContactActivityAttachmentLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKContactActivityAttachmentModel))
 
         Dim ValidateReply = ValidateLocalTable(UseMasterDatabase)
-        If Not ValidateReply.Success Then Return ValidateReply.ToServerReplyContext()
+        If Not ValidateReply.Success Then Return New ServerLKModelReplyContext(Of LKContactActivityAttachmentModel) With {.Success = False, .ErrorContext = ValidateReply.ErrorContext}
 
         Dim TableName As String = "tblContactActivityAttachment"
         If UseMasterDatabase Then TableName &= "Master"
