@@ -404,6 +404,10 @@ DoNewRecord:
             ' Errors outside the per-command handlers record the connection string instead of
             ' the SQL.
             sr.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            checkSQLCmd.Dispose()
+            updateSQLCmd.Dispose()
+            newSQLCmd.Dispose()
         End Try
 
         Return sr
@@ -579,7 +583,7 @@ DoNewRecord:
     ''' </summary>
     Public Async Function ContactActivityEventLookupItemAsync(ID As System.Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKContactActivityEventModel))
         Dim lr = ValidateLocalTable(UseMasterDatabase)
-        If lr.Success = False Then Return lr.ToServerReplyContext
+        If lr.Success = False Then Return New ServerLKModelReplyContext(Of LKContactActivityEventModel) With {.Success = False, .ErrorContext = lr.ErrorContext}
 
         Dim TableName = "tblContactActivityEvent"
         If UseMasterDatabase Then
