@@ -450,6 +450,10 @@ left join tblContact RecipientContact on RecipientContact.ContactID=tblContactAc
             _rc.Success = False
             _rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
             _rc.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            _selectCommand.Dispose()
+            _updateCommand.Dispose()
+            _insertCommand.Dispose()
         End Try
 
         Return _rc
@@ -600,7 +604,7 @@ left join tblContact RecipientContact on RecipientContact.ContactID=tblContactAc
     ''' </summary>
     Public Async Function ContactActivityItemLookupItemAsync(ByVal ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKContactActivityItemModel))
         Dim _validate As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If _validate.Success = False Then Return _validate.ToServerReplyContext
+        If _validate.Success = False Then Return New ServerLKModelReplyContext(Of LKContactActivityItemModel) With {.Success = False, .ErrorContext = _validate.ErrorContext}
 
         Dim _tableName As String = "tblContactActivityItem"
         If UseMasterDatabase Then _tableName &= "Master"
