@@ -441,6 +441,10 @@ Public Class ContactActivityProxy
                 Reply.Success = False
                 Reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 Reply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+            Finally
+                SelectCmd.Dispose()
+                UpdateCmd.Dispose()
+                InsertCmd.Dispose()
             End Try
             Return Reply
         Else
@@ -623,7 +627,7 @@ Public Class ContactActivityProxy
                 End Try
             End Using
         Else
-            Return ValidateReply.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKContactActivityModel) With {.Success = False, .ErrorContext = ValidateReply.ErrorContext}
         End If
         Return Reply
     End Function
@@ -876,7 +880,7 @@ Public Class ContactActivityProxy
                         Else
                             ' A failed contact lookup ends the whole call before anything is
                             ' saved, because the activity is only written after the loop.
-                            Return CPReply.ToServerReplyContext
+                            Return New ServerMailReplyContext With {.Success = False, .ErrorContext = CPReply.ErrorContext}
                         End If
                         CPReply = Await ContactProx.GetContactByWorkEmailAsync(ToEmail, False)
                         If CPReply.Success Then
@@ -884,7 +888,7 @@ Public Class ContactActivityProxy
                                 If Not ContactList.Contains(c.ContactID) Then ContactList.Add(c.ContactID)
                             Next
                         Else
-                            Return CPReply.ToServerReplyContext
+                            Return New ServerMailReplyContext With {.Success = False, .ErrorContext = CPReply.ErrorContext}
                         End If
                     Else
                         ContactList.Add(ContactGuid.Value)
