@@ -685,6 +685,10 @@ left join tblPersona on tblPersona.Persona=tblContactAssociation.Persona", UseMa
                 m.Success = False
                 m.ErrorContext = GetErrorContext(ex2, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 m.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+            Finally
+                dataExists.Dispose()
+                cmdInsert.Dispose()
+                cmdUpsert.Dispose()
             End Try
             Return m
         Else
@@ -766,6 +770,8 @@ left join tblPersona on tblPersona.Persona=tblContactAssociation.Persona", UseMa
                     m.Success = False
                     m.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     m.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(cmdDelete)
+                Finally
+                    cmdDelete.Dispose()
                 End Try
             Else
                 Dim cmdUpdate As New SqliteCommand("Update " & sLocalTableName & " Set RecordDeleted = 1 where [ContactAssociation] In (" & sGuids & ")", LocalDatabase.LocalDatabaseConnection)
@@ -776,6 +782,8 @@ left join tblPersona on tblPersona.Persona=tblContactAssociation.Persona", UseMa
                     m.Success = False
                     m.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                     m.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(cmdUpdate)
+                Finally
+                    cmdUpdate.Dispose()
                 End Try
             End If
             Return m
