@@ -346,6 +346,10 @@ Public Class ContactConsentProxy
       ' Covers failures outside the per-command handlers. The connection string is attached to
       ' the error to show which database file was in use.
       response.ErrorContext.AdditionalInformation = "Connection String : " + LocalDatabase.LocalDatabaseConnection.ConnectionString
+    Finally
+      ExistsSQLCommand.Dispose()
+      UpdateSQLCommand.Dispose()
+      InsertSQLCommand.Dispose()
     End Try
     Return response
   End Function
