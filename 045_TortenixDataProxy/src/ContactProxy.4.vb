@@ -195,6 +195,10 @@ Partial Public Class ContactProxy
             ReturnServerReplyContext.Success = False
             ReturnServerReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
             ReturnServerReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SqliteCommandSelect.Dispose()
+            SqliteCommandUpdate.Dispose()
+            SqliteCommandInsert.Dispose()
         End Try
         Return ReturnServerReplyContext
     End Function
