@@ -100,7 +100,7 @@ Partial Public Class ContactProxy
         Dim TableValidation = ValidateLocalTable(UseMasterDatabase)
         If TableValidation.Success = False Then
             'If the table is not verified then we cannot process it
-            Return TableValidation.ToServerReplyContext()
+            Return New ServerLKModelReplyContext(Of LKContactModel) With {.Success = False, .ErrorContext = TableValidation.ErrorContext}
         End If
         Dim syncTable As String = "tblContact"
         If UseMasterDatabase Then syncTable &= "Master"
