@@ -274,6 +274,10 @@ Public Class ContactTagProxy
             vReply.Success = False
             vReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             vReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            vSQLSelect.Dispose()
+            vSQLUpdate.Dispose()
+            vSQLInsert.Dispose()
         End Try
 
         Return vReply
@@ -408,7 +412,7 @@ Public Class ContactTagProxy
     Public Async Function ContactTagLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKContactTagModel))
         Dim vValidateResult = ValidateLocalTable(UseMasterDatabase)
         If Not vValidateResult.Success Then
-            Return vValidateResult.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKContactTagModel) With {.Success = False, .ErrorContext = vValidateResult.ErrorContext}
         End If
 
         Dim vTableName As String = "tblContactTag"
