@@ -464,6 +464,10 @@ Public Class CustomerProxy
                 dbreply.Success = False
                 dbreply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                 dbreply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+            Finally
+                sqlcheckCommand.Dispose()
+                sqlUpdateCommand.Dispose()
+                sqlInsertCommand.Dispose()
             End Try
             Return dbreply
         Else
@@ -547,6 +551,8 @@ Public Class CustomerProxy
                     reply.Success = False
                     reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     reply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(sDelete)
+                Finally
+                    sDelete.Dispose()
                 End Try
             Else
                 'Update Records
@@ -558,6 +564,8 @@ Public Class CustomerProxy
                     reply.Success = False
                     reply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                     reply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(sUpdate)
+                Finally
+                    sUpdate.Dispose()
                 End Try
             End If
             Return reply
@@ -623,7 +631,7 @@ Public Class CustomerProxy
     ''' </summary>
     Public Async Function CustomerLookupItemAsync(ByVal ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKCustomerModel))
         Dim Status As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If Status.Success = False Then Return Status.ToServerReplyContext
+        If Status.Success = False Then Return New ServerLKModelReplyContext(Of LKCustomerModel) With {.Success = False, .ErrorContext = Status.ErrorContext}
         Dim TableName As String = "tblCustomer"
         If UseMasterDatabase = True Then TableName &= "Master"
         Dim reply As New ServerLKModelReplyContext(Of LKCustomerModel)
