@@ -189,6 +189,10 @@ Partial Public Class DLInvoiceLineProxy
             serverReply.Success = False
             serverReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             serverReply.ErrorContext.AdditionalInformation = $"Connection String : {LocalDatabase.LocalDatabaseConnection.ConnectionString}"
+        Finally
+            CheckExisting.Dispose()
+            UpdateStatement.Dispose()
+            InsertStatement.Dispose()
         End Try
 
         Return serverReply
