@@ -508,6 +508,10 @@ Public Class DLInvoiceProxy
             ' This catches failures outside the per-model blocks, such as building the parameter
             ' list. It records the connection string instead of a command.
             serverReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            updCmd.Dispose()
+            updateCMD.Dispose()
+            insCmd.Dispose()
         End Try
         Return serverReply
     End Function
@@ -722,7 +726,7 @@ Public Class DLInvoiceProxy
                 End Try
             End Using
         Else
-            Return ValidateReply.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKDLInvoiceModel) With {.Success = False, .ErrorContext = ValidateReply.ErrorContext}
         End If
     End Function
 
