@@ -316,6 +316,10 @@ Public Class DLReceiptProxy
             ret.Success = False
             ret.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             ret.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            mySQLi_CheckIfExists.Dispose()
+            mySQLi_Update.Dispose()
+            mySQLi_Insert.Dispose()
         End Try
         Return ret
     End Function
