@@ -349,6 +349,10 @@ Public Class DLRefundLineProxy
             ' Failures outside the per-row handlers carry the connection string as extra
             ' detail.
             UpdReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            scmdCheck.Dispose()
+            scmdUpdate.Dispose()
+            scmdInsert.Dispose()
         End Try
         Return UpdReply
     End Function
@@ -500,7 +504,7 @@ Public Class DLRefundLineProxy
         'We are reading from a local database.
         'Before reading the data, we know we need to check and validate the table
         Dim vReply As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If Not vReply.Success Then Return vReply.ToServerReplyContext
+        If Not vReply.Success Then Return New ServerLKModelReplyContext(Of LKDLRefundLineModel) With {.Success = False, .ErrorContext = vReply.ErrorContext}
 
         Dim TableName As String = "tblDLRefundLine"
         If UseMasterDatabase Then TableName += "Master"
