@@ -375,6 +375,10 @@ Public Class DLRefundProxy
             SRC.Success = False
             SRC.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             SRC.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            scmdI.Dispose()
+            scmdU.Dispose()
+            scmdA.Dispose()
         End Try
 
         Return SRC
