@@ -371,6 +371,10 @@ Public Class DashboardItemProxy
       ' string instead of a command.
       FunctionReturn.ErrorContext.AdditionalInformation = $"Connection String : {LocalDatabase.LocalDatabaseConnection.ConnectionString}"
 
+    Finally
+      LocalSelectCommand.Dispose()
+      LocalUpdateCommand.Dispose()
+      LocalInsertCommand.Dispose()
     End Try
     Return FunctionReturn
 
@@ -574,7 +578,7 @@ Public Class DashboardItemProxy
 
       End Using
     Else
-      Return ValidateTableResult.ToServerReplyContext()
+      Return New ServerLKModelReplyContext(Of LKDashboardItemModel) With {.Success = False, .ErrorContext = ValidateTableResult.ErrorContext}
     End If
 
 
