@@ -317,6 +317,10 @@ Public Class DataPointEventProxy
             rc.Success = False
             rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             rc.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            CheckCommand.Dispose()
+            UpdateCommand.Dispose()
+            InsertCommand.Dispose()
         End Try
         Return rc
     End Function
@@ -499,7 +503,7 @@ Public Class DataPointEventProxy
             End Using
         Else
             ' A validation failure returns the error context from the table check.
-            Return pvrc.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKDataPointEventModel) With {.Success = False, .ErrorContext = pvrc.ErrorContext}
         End If
     End Function
 
