@@ -311,6 +311,10 @@ Public Class DataPointProxy : Inherits TortenixBaseProxy
             ReplyContext.Success = False
             ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SelectCmd.Dispose()
+            UpdateCmd.Dispose()
+            InsertCmd.Dispose()
         End Try
         Return ReplyContext
     End Function
@@ -500,7 +504,7 @@ Public Class DataPointProxy : Inherits TortenixBaseProxy
                 If SelectCmd IsNot Nothing Then SelectCmd.Dispose()
             End Try
         Else
-            Return ValidateDataPointTableContext.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKDataPointModel) With {.Success = False, .ErrorContext = ValidateDataPointTableContext.ErrorContext}
         End If
     End Function
     ''' <summary>
