@@ -154,6 +154,10 @@ Partial Public Class DebtorProxy
             ReplyContext.Success = False
             ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            DebtorCheck.Dispose()
+            sqlStringforupdate.Dispose()
+            sqlStringForInsert.Dispose()
         End Try
 
         Return ReplyContext
