@@ -237,6 +237,10 @@ Public Class DepartmentProxy
       Reply.Success = False
       Reply.ErrorContext = ProxyHelper.GetErrorContext(CommandError, System.Reflection.MethodBase.GetCurrentMethod.ToString)
       Reply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+    Finally
+      ReadCommand.Dispose()
+      UpdateCommand.Dispose()
+      InsertCommand.Dispose()
     End Try
     ' All done.
     Return Reply
@@ -393,7 +397,7 @@ Public Class DepartmentProxy
     Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKDepartmentModel))
 
     Dim Validate As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-    If Not Validate.Success Then Return Validate.ToServerReplyContext
+    If Not Validate.Success Then Return New ServerLKModelReplyContext(Of LKDepartmentModel) With {.Success = False, .ErrorContext = Validate.ErrorContext}
 
     Dim TableName As String = "tblDepartment"
     If UseMasterDatabase Then TableName &= "Master"
