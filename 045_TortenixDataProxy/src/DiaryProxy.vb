@@ -422,6 +422,10 @@ Public Class DiaryProxy
                 ReturnValue.Success = False
                 ReturnValue.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                 ReturnValue.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+            Finally
+                sqlCheckCMD.Dispose()
+                sqlUpdateCMD.Dispose()
+                sqlInsertCMD.Dispose()
             End Try
         Else
             Return TableValidation.ToServerReplyContext()
@@ -578,7 +582,7 @@ Public Class DiaryProxy
                 End Try
             End Using
         Else
-            Return lkTableValidation.ToServerReplyContext()
+            Return New ServerLKModelReplyContext(Of LKDiaryModel) With {.Success = False, .ErrorContext = lkTableValidation.ErrorContext}
         End If
         Return LKReply
     End Function
