@@ -306,6 +306,10 @@ Public Class DisabilityProxy
 				oReturn.Success = False
 				oReturn.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString)
 				oReturn.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+			Finally
+				oFindCmd.Dispose()
+				oEdit.Dispose()
+				oNew.Dispose()
 			End Try
 			Return oReturn
 		Else
@@ -490,7 +494,7 @@ Public Class DisabilityProxy
 			End Using
 			Return oReturn
 		Else
-			Return oTable.ToServerReplyContext
+			Return New ServerLKModelReplyContext(Of LKDisabilityModel) With {.Success = False, .ErrorContext = oTable.ErrorContext}
 		End If
 	End Function
 
