@@ -504,6 +504,10 @@ Public Class DiscountCodeProxy
             reply.Success = False
             reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             reply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            CheckCommand.Dispose()
+            UpdateCommand.Dispose()
+            InsertCommand.Dispose()
         End Try
         Return reply
     End Function
@@ -678,7 +682,7 @@ Public Class DiscountCodeProxy
         Dim ValidateLocal = ValidateLocalTable(UseMasterDatabase)
 
         If Not ValidateLocal.Success Then
-            Return ValidateLocal.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKDiscountCodeModel) With {.Success = False, .ErrorContext = ValidateLocal.ErrorContext}
         End If
 
         Dim TableName = "tblDiscountCode"
