@@ -232,6 +232,10 @@ Public Class DocumentTemplateProxy
             OutputReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             OutputReplyContext.ErrorContext.AdditionalInformation =
             "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            dbGetCmd.Dispose()
+            dbUpdateCmd.Dispose()
+            dbInsertCmd.Dispose()
         End Try
         Return OutputReplyContext
     End Function
@@ -375,7 +379,7 @@ Public Class DocumentTemplateProxy
                 Return OutputReplyContext
             End Using
         Else
-            Return LocalTableReply.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKDocumentTemplateModel) With {.Success = False, .ErrorContext = LocalTableReply.ErrorContext}
         End If
     End Function 
 
