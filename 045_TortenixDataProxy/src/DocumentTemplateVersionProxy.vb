@@ -250,6 +250,10 @@ Public Class DocumentTemplateVersionProxy
             rc.Success = False
             rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             rc.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SelectCmd.Dispose()
+            UpdateCmd.Dispose()
+            InsertCmd.Dispose()
         End Try
         Return rc
     End Function
@@ -325,6 +329,8 @@ Public Class DocumentTemplateVersionProxy
                 rc.Success = False
                 rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                 rc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(DeleteCmd)
+            Finally
+                DeleteCmd.Dispose()
             End Try
         Else
             Dim DeleteCmd As New SqliteCommand("Update " & Table & " Set RecordDeleted = 1 where [DocumentTemplateVersion] In (" & GuidList & ")", LocalDatabase.LocalDatabaseConnection)
@@ -335,6 +341,8 @@ Public Class DocumentTemplateVersionProxy
                 rc.Success = False
                 rc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                 rc.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(DeleteCmd)
+            Finally
+                DeleteCmd.Dispose()
             End Try
         End If
         Return rc
@@ -412,7 +420,7 @@ Public Class DocumentTemplateVersionProxy
                 End Try
             End Using
         Else
-            Return rc.ToServerReplyContext()
+            Return New ServerLKModelReplyContext(Of LKDocumentTemplateVersionModel) With {.Success = False, .ErrorContext = rc.ErrorContext}
         End If
 
     End Function
