@@ -275,6 +275,10 @@ Public Class EmailTemplateProxy
             cmd.Success = False
             cmd.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             cmd.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            sqlSelect.Dispose()
+            sqlUpdate.Dispose()
+            sqlInsert.Dispose()
         End Try
         Return cmd
     End Function
@@ -442,7 +446,7 @@ Public Class EmailTemplateProxy
         Dim reslocal = ValidateLocalTable(UseMasterDatabase)
         If reslocal.Success Then
         Else
-            Return reslocal.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKEmailTemplateModel) With {.Success = False, .ErrorContext = reslocal.ErrorContext}
         End If
         '********************************************
         Dim strLocalTable As String = "tblEmailTemplate"
