@@ -374,6 +374,10 @@ left join tblContact on ContactID=UserID", UseMasterDatabase)
             pSaveReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             ' An unexpected failure records the connection string instead of the SQL text.
             pSaveReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabaseConnection.ConnectionString
+        Finally
+            cmdRecord.Dispose()
+            cmdUpdate.Dispose()
+            cmdInsert.Dispose()
         End Try
 
         Return pSaveReply
@@ -531,7 +535,7 @@ left join tblContact on ContactID=UserID", UseMasterDatabase)
         Dim pReply = ValidateLocalTable(UseMasterDatabase)
 
         If Not pReply.Success Then
-            Return pReply.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKErrorLogModel) With {.Success = False, .ErrorContext = pReply.ErrorContext}
         End If
 
         Dim TableName As String = "tblErrorLog"
