@@ -279,6 +279,10 @@ Public Class EthnicGroupProxy
             ' Errors thrown outside the per-command handlers report the connection string instead
             ' of the command text.
             res.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            selectCmd.Dispose()
+            updateCmd.Dispose()
+            insertCmd.Dispose()
         End Try
 
         Return res
@@ -436,7 +440,7 @@ Public Class EthnicGroupProxy
         Dim VCTResponse = ValidateLocalTable(UseMasterDatabase)
 
         If VCTResponse.Success = False Then
-            return VCTResponse.ToServerReplyContext
+            return New ServerLKModelReplyContext(Of LKEthnicGroupModel) With {.Success = False, .ErrorContext = VCTResponse.ErrorContext}
         End If
 
         Dim LocalTableName As String = "tblEthnicGroup"
