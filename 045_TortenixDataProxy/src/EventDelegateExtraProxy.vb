@@ -386,6 +386,10 @@ Public Class EventDelegateExtraProxy
             mReturn.Success = False
             mReturn.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
             mReturn.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            cmSelectExisting.Dispose()
+            cmUpdate.Dispose()
+            cmInsert.Dispose()
         End Try
 
         Return mReturn
@@ -469,6 +473,8 @@ Public Class EventDelegateExtraProxy
                 mReturn.Success = False
                 mReturn.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
                 mReturn.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmDelete)
+            Finally
+                cmDelete.Dispose()
             End Try
         Else
             Dim cmUpdate = New SqliteCommand("Update " & mTableName & " Set RecordDeleted = 1 where [EventDelegateExtra] In (" & mList & ")", LocalDatabase.LocalDatabaseConnection)
@@ -479,6 +485,8 @@ Public Class EventDelegateExtraProxy
                 mReturn.Success = False
                 mReturn.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
                 mReturn.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmUpdate)
+            Finally
+                cmUpdate.Dispose()
             End Try
         End If
 
@@ -545,7 +553,7 @@ Public Class EventDelegateExtraProxy
     Public Async Function EventDelegateExtraLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKEventDelegateExtraModel))
         Dim mValidateTableReply = ValidateLocalTable(UseMasterDatabase)
         If mValidateTableReply.Success = False Then
-            Return mValidateTableReply.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKEventDelegateExtraModel) With {.Success = False, .ErrorContext = mValidateTableReply.ErrorContext}
         End If
 
         Dim mTableName = "tblEventDelegateExtra"
