@@ -234,6 +234,10 @@ Partial Public Class EventDelegateProxy
             Reply.Success = False
             Reply.ErrorContext = GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
             Reply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            cmdCheck.Dispose()
+            cmdEventDelegate.Dispose()
+            cmdNew.Dispose()
         End Try
         ' An empty list skips the loop entirely and returns the new Reply with nothing written.
         Return Reply
