@@ -131,7 +131,7 @@ Partial Public Class EventDelegateProxy
 
     Public Async Function EventDelegateLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKEventDelegateModel))
         Dim ValidateTableResponse As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If Not ValidateTableResponse.Success Then Return ValidateTableResponse.ToServerReplyContext
+        If Not ValidateTableResponse.Success Then Return New ServerLKModelReplyContext(Of LKEventDelegateModel) With {.Success = False, .ErrorContext = ValidateTableResponse.ErrorContext}
 
         Dim strSQL As String
         strSQL = "tblEventDelegate"
