@@ -432,6 +432,10 @@ Public Class EventExtraProxy
             ' This catch handles failures outside the per-command handlers, so no command text
             ' is documented and the connection string is attached instead.
             rv.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            cmd.Dispose()
+            ins.Dispose()
+            upd.Dispose()
         End Try
 
         Return rv
@@ -618,7 +622,7 @@ Public Class EventExtraProxy
                 End Try
             End Using
         Else
-            Return SR.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKEventExtraModel) With {.Success = False, .ErrorContext = SR.ErrorContext}
         End If
     End Function
 
