@@ -240,6 +240,10 @@ Partial Public Class EventProxy
             replyContext.Success = False
             replyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             replyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            RowExistsSQLiteCommand.Dispose()
+            RowUpdateSQLiteCommand.Dispose()
+            RowInsertSQLiteCommand.Dispose()
         End Try
 
         ' The reply is only marked unsuccessful by the Catch blocks. A run with no failures
