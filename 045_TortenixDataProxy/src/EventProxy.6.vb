@@ -159,7 +159,7 @@ Partial Public Class EventProxy
                                           Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKEventModel))
 
         Dim ScopeValidation = Me.ValidateLocalTable(UseMasterDatabase)
-        If Not ScopeValidation.Success Then Return ScopeValidation.ToServerReplyContext
+        If Not ScopeValidation.Success Then Return New ServerLKModelReplyContext(Of LKEventModel) With {.Success = False, .ErrorContext = ScopeValidation.ErrorContext}
 
         Dim lctblName As String = "tblEvent"
         If UseMasterDatabase Then lctblName &= "Master"
