@@ -298,6 +298,10 @@ Public Class ExamBoardCentreProxy
             ' Only failures outside the per-item handlers reach here, and these are reported with
             ' the connection string.
             lvReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            lvSelectCMD.Dispose()
+            lvUpdateCMD.Dispose()
+            lvInsertCMD.Dispose()
         End Try
         Return lvReply
     End Function
@@ -449,7 +453,7 @@ Public Class ExamBoardCentreProxy
     Public Async Function ExamBoardCentreLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKExamBoardCentreModel))
         Dim lvValidateReply = ValidateLocalTable(UseMasterDatabase)
         If Not lvValidateReply.Success Then
-            Return lvValidateReply.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKExamBoardCentreModel) With {.Success = False, .ErrorContext = lvValidateReply.ErrorContext}
         End If
         Dim lvTableName = "tblExamBoardCentre"
         If UseMasterDatabase Then
