@@ -209,6 +209,10 @@ Public Class ExamBoardGradeProxy
 			LocalReply.Success = False
 			LocalReply.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
 			LocalReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+		Finally
+			CheckCmd.Dispose()
+			UpdateCmd.Dispose()
+			InsertCmd.Dispose()
 		End Try
 		Return LocalReply
 	End Function
@@ -314,7 +318,7 @@ Public Class ExamBoardGradeProxy
 	Public Async Function ExamBoardGradeLookupItemAsync(ByVal ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKExamBoardGradeModel))
 		Dim ValidateLocalTableReply = ValidateLocalTable(UseMasterDatabase)
 		If Not ValidateLocalTableReply.Success Then
-			Return ValidateLocalTableReply.ToServerReplyContext
+			Return New ServerLKModelReplyContext(Of LKExamBoardGradeModel) With {.Success = False, .ErrorContext = ValidateLocalTableReply.ErrorContext}
 		End If
 		Dim TableName As String = "tblExamBoardGrade"
 		If UseMasterDatabase Then
