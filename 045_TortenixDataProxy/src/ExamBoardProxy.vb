@@ -254,6 +254,10 @@ Public Class ExamBoardProxy
 			LocalReply.Success = False
 			LocalReply.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
 			LocalReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+		Finally
+			CheckCmd.Dispose()
+			UpdateCmd.Dispose()
+			InsertCmd.Dispose()
 		End Try
 		Return LocalReply
 	End Function
@@ -415,7 +419,7 @@ Public Class ExamBoardProxy
 	Public Async Function ExamBoardLookupItemAsync(ByVal ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKExamBoardModel))
 		Dim ValidateLocalTableReply = ValidateLocalTable(UseMasterDatabase)
 		If Not ValidateLocalTableReply.Success Then
-			Return ValidateLocalTableReply.ToServerReplyContext
+			Return New ServerLKModelReplyContext(Of LKExamBoardModel) With {.Success = False, .ErrorContext = ValidateLocalTableReply.ErrorContext}
 		End If
 		Dim TableName As String = "tblExamBoard"
 		If UseMasterDatabase Then
