@@ -226,6 +226,10 @@ Partial Public Class ExamSessionApplicantProxy
             objResult.Success = False
             objResult.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod().ToString())
             objResult.ErrorContext.AdditionalInformation = String.Concat("Connection String : ", LocalDatabase.LocalDatabaseConnection.ConnectionString)
+        Finally
+            CheckExists.Dispose()
+            UpdateToLocalDB.Dispose()
+            AddToLocalDB.Dispose()
         End Try
         ' An empty list skips the loop and returns the result object exactly as constructed.
         ' Otherwise the object is only changed when an error is caught.
