@@ -180,7 +180,7 @@ Partial Public Class ExamSessionApplicantProxy
 
         lvValidateReplyContext = ValidateLocalTable(UseMasterDatabase)
         If Not lvValidateReplyContext.Success Then
-            Return lvValidateReplyContext.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKExamSessionApplicantModel) With {.Success = False, .ErrorContext = lvValidateReplyContext.ErrorContext}
         End If
 
         lvTableNamelocal = "tblExamSessionApplicant"
