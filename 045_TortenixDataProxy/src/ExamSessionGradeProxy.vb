@@ -455,6 +455,10 @@ Public Class ExamSessionGradeProxy
             ReplyContext.Success = False
             ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            selCommand.Dispose()
+            updCommand.Dispose()
+            insCommand.Dispose()
         End Try
         Return ReplyContext
     End Function
@@ -668,7 +672,7 @@ Public Class ExamSessionGradeProxy
                 End Try
             End Using
         Else
-            Return VersionContext.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKExamSessionGradeModel) With {.Success = False, .ErrorContext = VersionContext.ErrorContext}
         End If
     End Function
 
