@@ -193,6 +193,10 @@ Partial Public Class ExamSessionProxy
             rtnObj.Success = False
             rtnObj.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
             rtnObj.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            readCmd.Dispose()
+            updateCmd.Dispose()
+            insertCmd.Dispose()
         End Try
 
         Return rtnObj
