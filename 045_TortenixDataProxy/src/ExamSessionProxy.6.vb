@@ -139,7 +139,7 @@ Partial Public Class ExamSessionProxy
 
     'Validate the required local tables exist
     Dim checkC As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-    If Not checkC.Success Then Return checkC.ToServerReplyContext
+    If Not checkC.Success Then Return New ServerLKModelReplyContext(Of LKExamSessionModel) With {.Success = False, .ErrorContext = checkC.ErrorContext}
     Dim szExamSessionTableName As String = "tblExamSession"
     If UseMasterDatabase Then szExamSessionTableName &= "Master"
 
