@@ -268,6 +268,9 @@ Public Class FacultyProxy
       _setStorageReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
       _setStorageReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
     Finally
+      _checkCommand.Dispose()
+      _updateCommand.Dispose()
+      _insertCommand.Dispose()
     End Try
     '-----------------------------------------------------------------------------
     Return _setStorageReply
@@ -447,7 +450,7 @@ Public Class FacultyProxy
     Dim TableName As String = "tblFaculty"
     If UseMasterDatabase Then TableName += "Master"
     '-----------------------------------------------------------------------------
-    If Not _validateReply.Success Then Return _validateReply.ToServerReplyContext
+    If Not _validateReply.Success Then Return New ServerLKModelReplyContext(Of LKFacultyModel) With {.Success = False, .ErrorContext = _validateReply.ErrorContext}
     '-----------------------------------------------------------------------------
     '-----------------------------------------------------------------------------
     Dim _lookupReply As New ServerLKModelReplyContext(Of LKFacultyModel)
