@@ -306,6 +306,10 @@ Public Class GenreProxy
 				oReturn.Success = False
 				oReturn.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString)
 				oReturn.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+			Finally
+				oFindCmd.Dispose()
+				oEdit.Dispose()
+				oNew.Dispose()
 			End Try
 			Return oReturn
 		Else
@@ -486,7 +490,7 @@ Public Class GenreProxy
 			End Using
 			Return oReturn
 		Else
-			Return oTable.ToServerReplyContext
+			Return New ServerLKModelReplyContext(Of LKGenreModel) With {.Success = False, .ErrorContext = oTable.ErrorContext}
 		End If
 	End Function
 
