@@ -409,6 +409,10 @@ Public Class GroupEquipmentOrderProxy
             result.Success = False
             result.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             result.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            sel.Dispose()
+            upd.Dispose()
+            ins.Dispose()
         End Try
 
         Return result
@@ -581,7 +585,7 @@ Public Class GroupEquipmentOrderProxy
 
         Dim validation As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
 
-        If NOT validation.Success then Return validation.ToServerReplyContext
+        If NOT validation.Success then Return New ServerLKModelReplyContext(Of LKGroupEquipmentOrderModel) With {.Success = False, .ErrorContext = validation.ErrorContext}
 
         Dim TableName As String = "tblGroupEquipmentOrder"
 
