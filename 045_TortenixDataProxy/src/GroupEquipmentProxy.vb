@@ -261,6 +261,10 @@ Public Class GroupEquipmentProxy
             sr.Success = False
             sr.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
             sr.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            cmdExists.Dispose()
+            cmdUpdate.Dispose()
+            cmdInsert.Dispose()
         End Try
         Return sr
     End Function
@@ -392,7 +396,7 @@ Public Class GroupEquipmentProxy
     End Function
     Public Async Function GroupEquipmentLookupItemAsync(ByVal ID As System.Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKGroupEquipmentModel))
         Dim ValidateTableSR As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If Not ValidateTableSR.Success Then Return ValidateTableSR.ToServerReplyContext
+        If Not ValidateTableSR.Success Then Return New ServerLKModelReplyContext(Of LKGroupEquipmentModel) With {.Success = False, .ErrorContext = ValidateTableSR.ErrorContext}
 
         Dim TableName = "tblGroupEquipment"
         If UseMasterDatabase Then
