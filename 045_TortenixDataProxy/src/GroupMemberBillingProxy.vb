@@ -524,6 +524,10 @@ inner join tblDLInvoice on tblDLInvoice.TransID=tblDLInvoiceLine.TransID", UseMa
                 src.Success = False
                 src.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                 src.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+            Finally
+                SelectCommand.Dispose()
+                UpdateCommand.Dispose()
+                InsertCommand.Dispose()
             End Try
             Return src
         End If
@@ -711,7 +715,7 @@ inner join tblDLInvoice on tblDLInvoice.TransID=tblDLInvoiceLine.TransID", UseMa
             End Using
             Return src
         End If
-        Return VResult.ToServerReplyContext
+        Return New ServerLKModelReplyContext(Of LKGroupMemberBillingModel) With {.Success = False, .ErrorContext = VResult.ErrorContext}
     End Function
 
     ''' <summary>
