@@ -184,6 +184,10 @@ Partial Public Class GroupMemberProxy
             ServerReplyContext.Success = False
             ServerReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             ServerReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SelectMemberIDcmnd.Dispose()
+            UpdateMemberNocmnd.Dispose()
+            insertMemberNocmnd.Dispose()
         End Try
 
         Return ServerReplyContext
