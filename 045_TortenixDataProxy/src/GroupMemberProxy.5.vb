@@ -121,7 +121,7 @@ Partial Public Class GroupMemberProxy
                                       ) As Task(Of ServerLKModelReplyContext(Of LKGroupMemberModel))
 
         Dim vcr = ValidateLocalTable(UseMasterDatabase)
-        If Not vcr.Success Then Return vcr.ToServerReplyContext
+        If Not vcr.Success Then Return New ServerLKModelReplyContext(Of LKGroupMemberModel) With {.Success = False, .ErrorContext = vcr.ErrorContext}
 
         Dim tblName As String = "tblGroupMember"
         If UseMasterDatabase Then tblName &= "Master"
