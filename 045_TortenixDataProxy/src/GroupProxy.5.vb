@@ -259,6 +259,10 @@ PerformInsert:
             ' Here the connection string is attached instead of a command description, since
             ' the failure may not belong to any one command.
             ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            GroupCheckCommand.Dispose()
+            UpdateCommand.Dispose()
+            InsertCommand.Dispose()
         End Try
 
         Return ReplyContext
