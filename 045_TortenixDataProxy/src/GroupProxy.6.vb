@@ -127,7 +127,7 @@ Partial Public Class GroupProxy
         Dim LoopException As Exception
 
         ValidateResult = ValidateLocalTable(UseMasterDatabase)
-        If ValidateResult.Success = False Then Return ValidateResult.ToServerReplyContext()
+        If ValidateResult.Success = False Then Return New ServerLKModelReplyContext(Of LKGroupModel) With {.Success = False, .ErrorContext = ValidateResult.ErrorContext}
         TableName = "tblGroup"
         If UseMasterDatabase = True Then
             TableName = TableName & "Master"
