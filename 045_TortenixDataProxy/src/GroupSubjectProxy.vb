@@ -318,6 +318,10 @@ Public Class GroupSubjectProxy
             myRV.Success = False
             myRV.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             myRV.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            selectSQL.Dispose()
+            updateSQL.Dispose()
+            insertSQL.Dispose()
         End Try
         Return myRV
     End Function
@@ -400,6 +404,8 @@ Public Class GroupSubjectProxy
                 myRV.Success = False
                 myRV.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 myRV.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(deleteSQL)
+            Finally
+                deleteSQL.Dispose()
             End Try
         Else
             Dim deleteSQL As New SqliteCommand("Update " & myTableName & " Set RecordDeleted = 1 " &
@@ -412,6 +418,8 @@ Public Class GroupSubjectProxy
                 myRV.Success = False
                 myRV.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 myRV.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(deleteSQL)
+            Finally
+                deleteSQL.Dispose()
             End Try
         End If
         Return myRV
@@ -495,7 +503,7 @@ Public Class GroupSubjectProxy
             End Using
         End If
         ' Turns the failed validation reply into the error returned to the caller.
-        Return myRV.ToServerReplyContext()
+        Return New ServerLKModelReplyContext(Of LKGroupSubjectModel) With {.Success = False, .ErrorContext = myRV.ErrorContext}
     End Function
 
 #Region "Well Designed Database Functions for Local Database"
