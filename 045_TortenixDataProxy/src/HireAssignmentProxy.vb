@@ -294,6 +294,10 @@ left join tblContact P on P.ContactID=PupilID", UseMasterDatabase)
             vResponse.Success = False
             vResponse.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             vResponse.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            vCmd.Dispose()
+            vUpdateCmd.Dispose()
+            vInsertCmd.Dispose()
         End Try
         Return vResponse
     End Function
@@ -360,6 +364,8 @@ left join tblContact P on P.ContactID=PupilID", UseMasterDatabase)
                 vResponse.Success = False
                 vResponse.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                 vResponse.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(vDeleteCmd)
+            Finally
+                vDeleteCmd.Dispose()
             End Try
         Else
             'Update the record
@@ -371,6 +377,8 @@ left join tblContact P on P.ContactID=PupilID", UseMasterDatabase)
                 vResponse.Success = False
                 vResponse.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
                 vResponse.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(vUpdateCmd)
+            Finally
+                vUpdateCmd.Dispose()
             End Try
         End If
         Return vResponse
@@ -420,7 +428,7 @@ left join tblContact P on P.ContactID=PupilID", UseMasterDatabase)
     Public Async Function HireAssignmentLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKHireAssignmentModel))
         Dim vResult As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If Not vResult.Success Then
-            Return vResult.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKHireAssignmentModel) With {.Success = False, .ErrorContext = vResult.ErrorContext}
         End If
         Dim vTableName As String = "tblHireAssignment"
         If UseMasterDatabase Then vTableName &= "Master"
