@@ -545,6 +545,10 @@ inner join tblDLInvoice on tblDLInvoice.TransID=tblDLInvoiceLine.TransID", UseMa
             lcmd.Success = False
             lcmd.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             lcmd.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            cmdSelect.Dispose()
+            cmdUpdate.Dispose()
+            cmdInsert.Dispose()
         End Try
 
         Return lcmd
@@ -717,7 +721,7 @@ inner join tblDLInvoice on tblDLInvoice.TransID=tblDLInvoiceLine.TransID", UseMa
         Dim src_domain = ValidateLocalTable(UseMasterDatabase)
 
         If src_domain.Success = False Then
-            Return src_domain.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKHireBillingModel) With {.Success = False, .ErrorContext = src_domain.ErrorContext}
         End If
 
         Dim ObjectName As String = "tblHireBilling"
