@@ -531,6 +531,10 @@ inner join tblContact PC on PC.ContactID = PupilId"
       ' Errors outside the per-command handlers carry the connection string instead of a command
       ' dump.
       tmpServerReplyContext.ErrorContext.AdditionalInformation = String.Concat("Connection String : ", LocalDatabase.LocalDatabaseConnection.ConnectionString)
+    Finally
+      SQLCommand.Dispose()
+      UpdateSQLCommand.Dispose()
+      InsertSQLCommand.Dispose()
     End Try
     Return tmpServerReplyContext
   End Function
@@ -699,7 +703,7 @@ inner join tblContact PC on PC.ContactID = PupilId"
     Dim tmpSQLiteCommand As SqliteCommand
 
     tmpServerObjectReplyContext = ValidateLocalTable(UseMasterDatabase)
-    If tmpServerObjectReplyContext.Success = False Then Return tmpServerObjectReplyContext.ToServerReplyContext
+    If tmpServerObjectReplyContext.Success = False Then Return New ServerLKModelReplyContext(Of LKHireModel) With {.Success = False, .ErrorContext = tmpServerObjectReplyContext.ErrorContext}
 
     TableName = "tblHire"
     If UseMasterDatabase = True Then TableName = String.Concat(TableName, "Master")
