@@ -326,7 +326,7 @@ Public Class InterestSourceProxy
 				End Try
 			End Using
 		Else
-			Return validateContext.ToServerReplyContext
+			Return New ServerLKModelReplyContext(Of LKInterestSourceModel) With {.Success = False, .ErrorContext = validateContext.ErrorContext}
 		End If
 	End Function
 End Class
