@@ -364,6 +364,10 @@ End Function
 
 			cReply.ErrorContext.AdditionalInformation = $"Connection String : {LocalDatabase.LocalDatabaseConnection.ConnectionString}"
 
+		Finally
+			command.Dispose()
+			commandUpdate.Dispose()
+			commandInsert.Dispose()
 		End Try
 
 		Return cReply
@@ -607,7 +611,7 @@ End Function
 
 		If iValidateReply.Success = False Then
 
-			Return iValidateReply.ToServerReplyContext
+			Return New ServerLKModelReplyContext(Of LKIssueAreaModel) With {.Success = False, .ErrorContext = iValidateReply.ErrorContext}
 
 		End If
 
