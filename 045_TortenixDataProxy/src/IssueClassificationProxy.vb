@@ -302,6 +302,10 @@ Public Class IssueClassificationProxy
             reply.Success = False
             reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             reply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString()
+        Finally
+            cmd.Dispose()
+            updateCmd.Dispose()
+            insertCmd.Dispose()
         End Try
 
         Return reply
@@ -477,7 +481,7 @@ Public Class IssueClassificationProxy
 
         Dim ObjectVersion As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
 
-        If Not ObjectVersion.Success Then Return ObjectVersion.ToServerReplyContext
+        If Not ObjectVersion.Success Then Return New ServerLKModelReplyContext(Of LKIssueClassificationModel) With {.Success = False, .ErrorContext = ObjectVersion.ErrorContext}
 
         Dim TableName As String = "tblIssueClassification"
         If UseMasterDatabase Then TableName = TableName & "Master"
