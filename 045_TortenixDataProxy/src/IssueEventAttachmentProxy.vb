@@ -284,6 +284,10 @@ Public Class IssueEventAttachmentProxy
             ' Failures outside the per-command handlers record the connection string instead of a
             ' command dump.
             rc.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            ChkCmd.Dispose()
+            UpdCmd.Dispose()
+            InsCmd.Dispose()
         End Try
         Return rc
     End Function
@@ -413,8 +417,8 @@ Public Class IssueEventAttachmentProxy
 
     Public Async Function IssueEventAttachmentLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKIssueEventAttachmentModel))
         Dim vrc = ValidateLocalTable(UseMasterDatabase)
-        ' Returns the validation failure converted to a plain server reply before any query runs.
-        If (Not vrc.Success) Then Return vrc.ToServerReplyContext()
+        ' Returns the validation failure as a lookup reply before any query runs.
+        If (Not vrc.Success) Then Return New ServerLKModelReplyContext(Of LKIssueEventAttachmentModel) With {.Success = False, .ErrorContext = vrc.ErrorContext}
         Dim tableName As String = "tblIssueEventAttachment"
         If (UseMasterDatabase) Then tableName += "Master"
         Dim rc As New ServerLKModelReplyContext(Of LKIssueEventAttachmentModel)
