@@ -374,6 +374,10 @@ Public Class IssueEventProxy
       SaveReply.Success = False
       SaveReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
       SaveReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+    Finally
+      SaveCmd.Dispose()
+      UpdateCmd.Dispose()
+      InsertCmd.Dispose()
     End Try
 
     Return SaveReply
