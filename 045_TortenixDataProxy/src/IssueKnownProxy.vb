@@ -364,6 +364,10 @@ Public Class IssueKnownProxy
 			replyContext.Success = False
 			replyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 			replyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+		Finally
+			sqlSelect.Dispose()
+			sqlUpdate.Dispose()
+			sqlInsert.Dispose()
 		End Try
 
 		Return replyContext
