@@ -713,6 +713,10 @@ left join tblContact CA on CA.ZendevioContactID=[tblIssue].AllocatedToZendevioID
             ' to help trace which database file was used.
             rtnrc.Success = False : rtnrc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             rtnrc.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            cmdchk.Dispose()
+            cmdupd.Dispose()
+            cmdadd.Dispose()
         End Try
 
 
