@@ -228,6 +228,10 @@ syncIssueSeverityModels As List(Of syncIssueSeverityModel),
             rVal.Success = False
             rVal.ErrorContext = GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
             rVal.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            cmdTestRecord.Dispose()
+            cmdUpdate.Dispose()
+            cmdInsert.Dispose()
         End Try
         Return rVal
     End Function
@@ -364,7 +368,7 @@ syncIssueSeverityModels As List(Of syncIssueSeverityModel),
     Public Async Function IssueSeverityLookupItemAsync(ID As System.Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKIssueSeverityModel))
 
         Dim VR As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If Not VR.Success Then Return VR.ToServerReplyContext
+        If Not VR.Success Then Return New ServerLKModelReplyContext(Of LKIssueSeverityModel) With {.Success = False, .ErrorContext = VR.ErrorContext}
         Dim ObjectName As String = "tblIssueSeverity"
         If UseMasterDatabase Then ObjectName &= "Master"
         Dim rVal As New ServerLKModelReplyContext(Of LKIssueSeverityModel)
