@@ -269,6 +269,10 @@ Public Class IssueTeamMemberProxy
       returnContext.Success = False
       returnContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
       returnContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+    Finally
+      checkCmd.Dispose()
+      insCmd.Dispose()
+      updCmd.Dispose()
     End Try
     Return returnContext
   End Function
