@@ -249,6 +249,10 @@ Public Class IssueTeamProxy
 			srReply.Success = False
 			srReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 			srReply.ErrorContext.AdditionalInformation = $"Connection String : {LocalDatabase.LocalDatabaseConnection.ConnectionString}"
+		Finally
+			dbSelCmd.Dispose()
+			dbUpdCmd.Dispose()
+			dbInsCmd.Dispose()
 		End Try
 
 		Return srReply
@@ -310,6 +314,8 @@ Public Class IssueTeamProxy
 				srReply.Success = False
 				srReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 				srReply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(dbDelCmd)
+			Finally
+				dbDelCmd.Dispose()
 			End Try
 		Else
 			Dim dbUpdDelCmd As New SQLiteCommand("Update " & sTableName & " Set RecordDeleted = 1 where [IssueTeam] In (" & sGuidList & ")", LocalDatabase.LocalDatabaseConnection)
@@ -320,6 +326,8 @@ Public Class IssueTeamProxy
 				srReply.Success = False
 				srReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 				srReply.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(dbUpdDelCmd)
+			Finally
+				dbUpdDelCmd.Dispose()
 			End Try
 		End If
 		Return srReply
@@ -367,7 +375,7 @@ Public Class IssueTeamProxy
 		Dim sTableName As String = "tblIssueTeam"
 		If UseMasterDatabase Then sTableName &= "Master"
 		If srTable.Success = False Then
-			Return srTable.ToServerReplyContext
+			Return New ServerLKModelReplyContext(Of LKIssueTeamModel) With {.Success = False, .ErrorContext = srTable.ErrorContext}
 		End If
 		Dim srRetVal As New ServerLKModelReplyContext(Of LKIssueTeamModel)
 		Using sqlCmd As New SQLiteCommand(String.Format(LookupSQL(UseMasterDatabase) & " where IssueTeam = '{0}' and " & sTableName & ".RecordDeleted=0 ", ID.ToString), LocalDatabase.LocalDatabaseConnection)
