@@ -280,6 +280,10 @@ Public Class JobRoleProxy
       Result.Success = False
       Result.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
       Result.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+    Finally
+      CheckRecord.Dispose()
+      UpdateRecord.Dispose()
+      InsertRecord.Dispose()
     End Try
     Return Result
   End Function
@@ -420,7 +424,7 @@ Public Class JobRoleProxy
   Public Async Function JobRoleLookupItemAsync(ByVal ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKJobRoleModel))
 
     Dim ValidateResult = ValidateLocalTable(UseMasterDatabase)
-    If Not ValidateResult.Success Then Return ValidateResult.ToServerReplyContext
+    If Not ValidateResult.Success Then Return New ServerLKModelReplyContext(Of LKJobRoleModel) With {.Success = False, .ErrorContext = ValidateResult.ErrorContext}
     Dim TableName As String = "tblJobRole"
     If UseMasterDatabase Then TableName &= "Master"
     Dim Reply As New ServerLKModelReplyContext(Of LKJobRoleModel)
