@@ -231,6 +231,10 @@ Public Class LanguageProxy
             cReply.Success = False
             cReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             cReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            CheckCommand.Dispose()
+            UpdateCommand.Dispose()
+            InsertCommand.Dispose()
         End Try
 
         Return cReply
@@ -383,7 +387,7 @@ Public Class LanguageProxy
 
     Public Async Function LanguageLookupItemAsync(ByVal ID As Guid, Optional UseMasterDatabase As Boolean = False) As Threading.Tasks.Task(Of ServerLKModelReplyContext(Of LKLanguageModel))
         Dim ValRep = ValidateLocalTable(UseMasterDatabase)
-        If Not (ValRep.Success) Then Return ValRep.ToServerReplyContext
+        If Not (ValRep.Success) Then Return New ServerLKModelReplyContext(Of LKLanguageModel) With {.Success = False, .ErrorContext = ValRep.ErrorContext}
         Dim TableName As String = "tblLanguage"
         If (UseMasterDatabase) Then
             TableName = TableName & "Master"
