@@ -235,6 +235,10 @@ Public Class LearningDurationProxy
       rvc.Success = False
       rvc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
       rvc.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+    Finally
+      cmdCheckExists.Dispose()
+      cmdUpDate.Dispose()
+      cmdInsert.Dispose()
     End Try
     Return rvc
   End Function
@@ -386,7 +390,7 @@ Public Class LearningDurationProxy
         End Try
       End Using
     Else
-      rc = cvm.ToServerReplyContext
+      rc = New Models.ServerLKModelReplyContext(Of LKLearningDurationModel) With {.Success = False, .ErrorContext = cvm.ErrorContext}
     End If
     Return rc
   End Function
