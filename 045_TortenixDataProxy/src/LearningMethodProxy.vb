@@ -250,6 +250,10 @@ Public Class LearningMethodProxy
             rc2.Success = False
             rc2.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             rc2.ErrorContext.AdditionalInformation = "Data Source : " & LocalDatabase.LocalDatabaseConnection.DataSource
+        Finally
+            CheckSQLite.Dispose()
+            UpdateSQLite.Dispose()
+            InsertSQLite.Dispose()
         End Try
         Return rc2
     End Function
@@ -432,7 +436,7 @@ Public Class LearningMethodProxy
                 End Try
             End Using
         Else
-            Return RC.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKLearningMethodModel) With {.Success = False, .ErrorContext = RC.ErrorContext}
         End If
     End Function
 End Class
