@@ -383,6 +383,10 @@ Public Class LeaveReasonProxy
         ' Reaching this handler means the failure happened outside the per-command handlers, so
         ' the connection string is recorded instead of a command.
         ReturnVal.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+      Finally
+        SelectCommand.Dispose()
+        UpdateCommand.Dispose()
+        InsertCommand.Dispose()
       End Try
     Else
       ReturnVal = ValidTable.ToServerReplyContext
