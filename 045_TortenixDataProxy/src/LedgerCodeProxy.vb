@@ -205,6 +205,10 @@ Public Class LedgerCodeProxy
             ReplyContext.Success = False
             ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodInfo.GetCurrentMethod.ToString)
             ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SelectCMD.Dispose()
+            UpdateCMD.Dispose()
+            InsertCMD.Dispose()
         End Try
         Return ReplyContext
     End Function
@@ -322,7 +326,7 @@ Public Class LedgerCodeProxy
     Public Async Function LedgerCodeLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKLedgerCodeModel))
         Dim ValidateLocalTableReply As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If Not ValidateLocalTableReply.Success Then
-            Return ValidateLocalTableReply.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKLedgerCodeModel) With {.Success = False, .ErrorContext = ValidateLocalTableReply.ErrorContext}
         End If
         Dim TableName As String = "tblLedgerCode"
         If UseMasterDatabase Then TableName &= "Master"
