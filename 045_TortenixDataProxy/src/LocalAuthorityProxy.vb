@@ -261,6 +261,10 @@ Public Class LocalAuthorityProxy
             Reply.Success = False
             Reply.ErrorContext = GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
             Reply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            cmdFind.Dispose()
+            cmdUpdate.Dispose()
+            cmdInsert.Dispose()
         End Try
         Return Reply
     End Function
@@ -419,7 +423,7 @@ Public Class LocalAuthorityProxy
                 End Try
             End Using
         Else
-            Return rplValidateLocal.ToServerReplyContext()
+            Return New ServerLKModelReplyContext(Of LKLocalAuthorityModel) With {.Success = False, .ErrorContext = rplValidateLocal.ErrorContext}
         End If
     End Function
 
