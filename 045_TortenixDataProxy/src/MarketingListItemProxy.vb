@@ -352,6 +352,10 @@ Public Class MarketingListItemProxy
             rtn.Success = False
             rtn.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod().ToString)
             rtn.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            CheckCmd.Dispose()
+            UpdateCmd.Dispose()
+            InsertCmd.Dispose()
         End Try
         Return rtn
         
@@ -502,7 +506,7 @@ Public Class MarketingListItemProxy
     Public Async Function MarketingListItemLookupItemAsync(ByVal ID As System.Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKMarketingListItemModel))
         Dim vrtn As ServerObjectReplyContext(Of Boolean)
         vrtn = Me.ValidateLocalTable(UseMasterDatabase)
-        If vrtn.Success = False Then Return vrtn.ToServerReplyContext
+        If vrtn.Success = False Then Return New ServerLKModelReplyContext(Of LKMarketingListItemModel) With {.Success = False, .ErrorContext = vrtn.ErrorContext}
         Dim LocalTableName As String = "tblMarketingListItem"
         If UseMasterDatabase = True Then LocalTableName &= "Master"
         Dim rtn As New ServerLKModelReplyContext(Of LKMarketingListItemModel)
