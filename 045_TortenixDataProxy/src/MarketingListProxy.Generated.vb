@@ -211,6 +211,10 @@ Partial Public Class MarketingListProxy
             response.Success = False
             response.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
             response.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            sqliteCmdSelect.Dispose()
+            sqliteCmdUpdate.Dispose()
+            sqliteCmdInsert.Dispose()
         End Try
 
         Return (response)
