@@ -200,7 +200,7 @@ Partial Public Class MarketingListProxy
 		ValidateResponse = ValidateLocalTable(UseMasterDatabase)
 
 		If ValidateResponse.Success = False Then
-			Return (ValidateResponse.ToServerReplyContext())
+			Return New ServerLKModelReplyContext(of LKMarketingListModel) With {.Success = False, .ErrorContext = ValidateResponse.ErrorContext}
 		End If	
 
 		Dim TableName as String
