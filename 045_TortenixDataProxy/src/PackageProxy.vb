@@ -385,6 +385,10 @@ Public Class PackageProxy
                 lvrReply.Success = False
                 lvrReply.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                 lvrReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabaseConnection.ConnectionString
+            Finally
+                lvSelectCommand.Dispose()
+                lvUpdateCommand.Dispose()
+                lvInsertCommand.Dispose()
             End Try
 
             Return lvrReply
@@ -546,7 +550,7 @@ Public Class PackageProxy
         If UseMasterDatabase Then lvTableName &= "Master"
 
         lvVResult = ValidateLocalTable(UseMasterDatabase)
-        If lvVResult.Success = False Then Return lvVResult.ToServerReplyContext
+        If lvVResult.Success = False Then Return New ServerLKModelReplyContext(Of LKPackageModel) With {.Success = False, .ErrorContext = lvVResult.ErrorContext}
         lvrReply = New ServerLKModelReplyContext(Of LKPackageModel)
         Using lvCommand As New SqliteCommand(String.Format(LookupSQL(UseMasterDatabase) & " where Package = '{0}' and " & lvTableName & ".RecordDeleted=0 ", ID.ToString), LocalDatabaseConnection)
             Try
