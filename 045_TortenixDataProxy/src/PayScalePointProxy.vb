@@ -374,6 +374,10 @@ Public Class PayScalePointProxy
             lReply.Success = False
             lReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             lReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            lCheckCommand.Dispose()
+            lUpdateCommand.Dispose()
+            lInsertCommand.Dispose()
         End Try
 
         Return lReply
@@ -511,7 +515,7 @@ Public Class PayScalePointProxy
     Public Async Function PayScalePointLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKPayScalePointModel))
         ' Validate table
         Dim TableValidation = ValidateLocalTable(UseMasterDatabase)
-        If TableValidation.Success = False Then Return TableValidation.ToServerReplyContext
+        If TableValidation.Success = False Then Return New ServerLKModelReplyContext(Of LKPayScalePointModel) With {.Success = False, .ErrorContext = TableValidation.ErrorContext}
         Dim ObjName As String = "tblPayScalePoint"
         If UseMasterDatabase Then ObjName = ObjName & "Master"
 
