@@ -236,6 +236,9 @@ Public Class PayScaleProxy
                 r.Success = False
                 r.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                 r.ErrorContext.AdditionalInformation = $"Connection String : {LocalDatabase.LocalDatabaseConnection.ConnectionString}"
+            Finally
+                cmdUpdate.Dispose()
+                cmdInsert.Dispose()
             End Try
             Return r
         End Using
@@ -393,7 +396,7 @@ Public Class PayScaleProxy
             End Using
             Return oReply
         Else
-            Return dr.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKPayScaleModel) With {.Success = False, .ErrorContext = dr.ErrorContext}
         End If
     End Function
 
