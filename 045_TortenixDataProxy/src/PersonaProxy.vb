@@ -265,6 +265,10 @@ Public Class PersonaProxy
             ReplyContext.Success = False
             ReplyContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SqlExistsCmd.Dispose()
+            SqlUpdateCmd.Dispose()
+            SqlInsertCmd.Dispose()
         End Try
 
         Return ReplyContext
@@ -425,7 +429,7 @@ Public Class PersonaProxy
                 End Try
             End Using
         Else
-            Return ResultContext.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKPersonaModel) With {.Success = False, .ErrorContext = ResultContext.ErrorContext}
         End If
 
         Return ReturnReplyContext
