@@ -215,6 +215,10 @@ Public Class ProductProxy
                 cmdResult.Success = False
                 cmdResult.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                 cmdResult.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+            Finally
+                cmdSelect.Dispose()
+                cmdUpdate.Dispose()
+                cmdInsert.Dispose()
             End Try
         Else
             cmdResult = Validated.ToServerReplyContext
@@ -361,7 +365,7 @@ Public Class ProductProxy
             End Using
             Return result
         Else
-            Return Validated.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKProductModel) With {.Success = False, .ErrorContext = Validated.ErrorContext}
         End If
     End Function
 #End Region
