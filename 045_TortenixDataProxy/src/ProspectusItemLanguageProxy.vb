@@ -301,6 +301,10 @@ Public Class ProspectusItemLanguageProxy
             RetVal.Success = False
             RetVal.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             RetVal.ErrorContext.AdditionalInformation = $"Connection String : {LocalDatabase.LocalDatabaseConnection.ConnectionString}"
+        Finally
+            updateRowCheckSql.Dispose()
+            updateRowSql.Dispose()
+            saveSQL.Dispose()
         End Try
 
         Return RetVal
@@ -464,7 +468,7 @@ Public Class ProspectusItemLanguageProxy
 
         Dim validateContext = Me.ValidateLocalTable(UseMasterDatabase)
         If validateContext.Success = False Then
-            Return validateContext.ToServerReplyContext
+            Return New Models.ServerLKModelReplyContext(Of Models.LKProspectusItemLanguageModel) With {.Success = False, .ErrorContext = validateContext.ErrorContext}
         End If
 
         Dim TableName As String = "tblProspectusItemLanguage"
