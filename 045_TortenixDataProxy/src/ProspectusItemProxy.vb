@@ -402,6 +402,10 @@ Public Class ProspectusItemProxy
                 ' Errors outside the per-command handlers are reported with the connection
                 ' string instead of a command.
                 ReturnObject.ErrorContext.AdditionalInformation = "Connection String : " + LocalDatabase.LocalDatabaseConnection.ConnectionString
+            Finally
+                CheckSQL.Dispose()
+                UpdateSQL.Dispose()
+                InsertSQL.Dispose()
             End Try
             Return ReturnObject
         Else
@@ -582,7 +586,7 @@ Public Class ProspectusItemProxy
                 End Try
             End Using
         Else
-            Return CheckLocalTable.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKProspectusItemModel) With {.Success = False, .ErrorContext = CheckLocalTable.ErrorContext}
         End If
     End Function
 
