@@ -319,6 +319,10 @@ Public Class ProspectusProxy
             replyContext.Success = False
             replyContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             replyContext.ErrorContext.AdditionalInformation = "Data Source : " & LocalDatabaseConnection.DataSource
+        Finally
+            cmdCheckExists.Dispose()
+            cmdUpdate.Dispose()
+            cmdInsert.Dispose()
         End Try
 
         Return replyContext
@@ -481,7 +485,7 @@ Public Class ProspectusProxy
 
         Dim replyContext As ServerLKModelReplyContext(Of LKProspectusModel)
         Dim responseData As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If Not responseData.Success Then Return responseData.ToServerReplyContext
+        If Not responseData.Success Then Return New ServerLKModelReplyContext(Of LKProspectusModel) With {.Success = False, .ErrorContext = responseData.ErrorContext}
 
         Dim tn As String = "tblProspectus"
         If UseMasterDatabase Then tn &= "Master"
