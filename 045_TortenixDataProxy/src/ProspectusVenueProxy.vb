@@ -415,6 +415,10 @@ Public Class ProspectusVenueProxy
             cmdReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
             cmdReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
 
+        Finally
+            cmd.Dispose()
+            cmdInsert.Dispose()
+            cmdUpdate.Dispose()
         End Try
 
         Return cmdReply
@@ -624,7 +628,7 @@ Public Class ProspectusVenueProxy
         Dim vtReply = ValidateLocalTable(UseMasterDatabase)
 
         If vtReply.Success = False Then
-            Return vtReply.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKProspectusVenueModel) With {.Success = False, .ErrorContext = vtReply.ErrorContext}
         End If
 
         Dim ObjListName As String = "tblProspectusVenue"
