@@ -378,6 +378,10 @@ Public Class PupilExamProxy
       Rtn.Success = False
       Rtn.ErrorContext = ProxyHelper.GetErrorContext(ex4,System.Reflection.MethodBase.GetCurrentMethod.ToString)
       Rtn.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+    Finally
+      SyncSelectCommand.Dispose()
+      SyncUpdateCommand.Dispose()
+      SyncInsertCommand.Dispose()
     End Try
     Return Rtn
   End Function
@@ -543,7 +547,7 @@ Public Class PupilExamProxy
         End Try
       End Using
     Else
-      Return ValidateReply.ToServerReplyContext
+      Return New ServerLKModelReplyContext(Of LKPupilExamModel) With {.Success = False, .ErrorContext = ValidateReply.ErrorContext}
     End If
   End Function
   
