@@ -221,6 +221,10 @@ Partial Public Class PupilProxy
             ' example, if syncPupilModels is Nothing, For Each throws here. The connection string
             ' is attached instead of a command.
             ReturnContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            CheckCommand.Dispose()
+            UpdateCMD.Dispose()
+            InsertCMD.Dispose()
         End Try
 
         ' This method only sets Success on failure. A run with no errors returns the context as it
