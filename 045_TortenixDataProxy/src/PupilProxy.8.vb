@@ -164,7 +164,7 @@ Partial Public Class PupilProxy
             End Using
             Return SRC
         Else
-            Return SR.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKPupilModel) With {.Success = False, .ErrorContext = SR.ErrorContext}
         End If
 
     End Function
