@@ -346,6 +346,10 @@ Public Class PupilSchoolProxy
             ' Errors outside the per-command handlers, such as opening the reader, are reported
             ' with the connection string instead of a command.
             _updateToSyncResult.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SqliteCheck.Dispose()
+            SqliteUpdate.Dispose()
+            SqliteInsert.Dispose()
         End Try
         Return _updateToSyncResult
     End Function
@@ -504,7 +508,7 @@ Public Class PupilSchoolProxy
         'check if table is validated, but only if needs to
         Dim _valdiateResults As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If Not _valdiateResults.Success Then
-            Return _valdiateResults.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKPupilSchoolModel) With {.Success = False, .ErrorContext = _valdiateResults.ErrorContext}
         End If
         Dim _tableName As String = "tblPupilSchool"
         If UseMasterDatabase Then _tableName &= "Master"
