@@ -318,6 +318,10 @@ Public Class QnADocumentProxy
             retVal.Success = False
             retVal.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
             retVal.ErrorContext.AdditionalInformation = "Data Source : " & LocalDatabase.LocalDatabaseConnection.DataSource
+        Finally
+            dbCheckCmd.Dispose()
+            dbUpdateCmd.Dispose()
+            dbInsertCmd.Dispose()
         End Try
         Return retVal
     End Function
@@ -483,7 +487,7 @@ Public Class QnADocumentProxy
     Public Async Function QnADocumentLookupItemAsync(ByVal ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKQnADocumentModel))
 
         Dim vr = ValidateLocalTable(UseMasterDatabase)
-        If Not vr.Success Then Return vr.ToServerReplyContext
+        If Not vr.Success Then Return New ServerLKModelReplyContext(Of LKQnADocumentModel) With {.Success = False, .ErrorContext = vr.ErrorContext}
 
         Dim tblName As String = "tblQnADocument"
         If UseMasterDatabase Then tblName &= "Master"
