@@ -246,6 +246,10 @@ Public Class QueryPredicateProxy
             Results.Success = False
             Results.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString)
             Results.ErrorContext.AdditionalInformation = "Data Source : " & LocalDatabase.LocalDatabaseConnection.DataSource
+        Finally
+            sqlquery.Dispose()
+            sqlupdate.Dispose()
+            sqlinsert.Dispose()
         End Try
 
         Return Results
@@ -320,6 +324,8 @@ Public Class QueryPredicateProxy
                 Results.Success = False
                 Results.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString)
                 Results.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlDelete)
+            Finally
+                sqlDelete.Dispose()
             End Try
         Else
             'If the record is not in the sync process we need to flag it for deletion.
@@ -332,6 +338,8 @@ Public Class QueryPredicateProxy
                 Results.Success = False
                 Results.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString)
                 Results.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlUpdate)
+            Finally
+                sqlUpdate.Dispose()
             End Try
         End If
         Return Results
@@ -406,7 +414,7 @@ Public Class QueryPredicateProxy
             End Using
             Return results
         Else
-            Return valCmd.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKQueryPredicateModel) With {.Success = False, .ErrorContext = valCmd.ErrorContext}
         End If
     End Function
     Public Async Function QueryPredicateLookupByQueryIDAsync(ByVal QueryID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerModelListReplyContext(Of LKQueryPredicateModel))
