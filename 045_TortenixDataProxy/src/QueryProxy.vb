@@ -252,6 +252,10 @@ Public Class QueryProxy
             rtnCmd.Success = False
             rtnCmd.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
             rtnCmd.ErrorContext.AdditionalInformation = "Data Source : " & LocalDatabase.LocalDatabaseConnection.DataSource
+        Finally
+            sdrPoh.Dispose()
+            updCmd.Dispose()
+            insCmd.Dispose()
         End Try
         Return rtnCmd
     End Function
@@ -313,6 +317,8 @@ Public Class QueryProxy
                 rtnCmd.Success = False
                 rtnCmd.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                 rtnCmd.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(delCmd)
+            Finally
+                delCmd.Dispose()
             End Try
         Else
             Dim updCmd As New SqliteCommand("Update " & [cstr] & " Set RecordDeleted = 1 where [QueryID] In (" & strIn & ")", LocalDatabase.LocalDatabaseConnection)
@@ -323,6 +329,8 @@ Public Class QueryProxy
                 rtnCmd.Success = False
                 rtnCmd.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
                 rtnCmd.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(updCmd)
+            Finally
+                updCmd.Dispose()
             End Try
         End If
         Return rtnCmd
@@ -372,7 +380,7 @@ Public Class QueryProxy
 
     Public Async Function QueryLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKQueryModel))
         Dim objR As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If Not objR.Success Then Return objR.ToServerReplyContext
+        If Not objR.Success Then Return New ServerLKModelReplyContext(Of LKQueryModel) With {.Success = False, .ErrorContext = objR.ErrorContext}
         Dim strTable As String = "tblQuery"
         If UseMasterDatabase Then
             strTable &= "Master"
