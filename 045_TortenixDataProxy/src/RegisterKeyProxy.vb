@@ -273,6 +273,10 @@ Public Class RegisterKeyProxy
       rc.Success = False
       rc.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodInfo.GetCurrentMethod.ToString())
       rc.ErrorContext.AdditionalInformation = $"Connection String : {LocalDatabase.LocalDatabaseConnection.ConnectionString}"
+    Finally
+      KeyCheckCmd.Dispose()
+      UpdateCmd.Dispose()
+      InsertCmd.Dispose()
     End Try
     Return rc
   End Function
