@@ -285,6 +285,10 @@ Public Class RelationshipTypeProxy
             ReplyItem.Success = False
             ReplyItem.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             ReplyItem.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            CountSQL.Dispose()
+            UpdateSQL.Dispose()
+            InsertSQL.Dispose()
         End Try
         Return ReplyItem
     End Function
@@ -430,7 +434,7 @@ Public Class RelationshipTypeProxy
     Public Async Function RelationshipTypeLookupItemAsync(ByVal ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Models.ServerLKModelReplyContext(Of Models.LKRelationshipTypeModel))
         Dim RC As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If Not RC.Success Then
-            Return RC.ToServerReplyContext()
+            Return New Models.ServerLKModelReplyContext(Of Models.LKRelationshipTypeModel) With {.Success = False, .ErrorContext = RC.ErrorContext}
         End If
         Dim TableName As String = "tblRelationshipType"
         If UseMasterDatabase Then
