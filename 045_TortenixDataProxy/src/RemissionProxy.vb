@@ -231,6 +231,10 @@ Public Function LookupSQL(Optional ByVal UseMasterDatabase As Boolean = False) A
       crc.Success = False
       crc.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
       crc.ErrorContext.AdditionalInformation = $"Connection String : {LocalDatabase.LocalDatabaseConnection.ConnectionString}"
+    Finally
+      lcmd.Dispose()
+      lucmd.Dispose()
+      linscmd.Dispose()
     End Try
     Return crc
   End Function
@@ -366,7 +370,7 @@ Public Function LookupSQL(Optional ByVal UseMasterDatabase As Boolean = False) A
   Public Async Function RemissionLookupItemAsync(ByVal ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKRemissionModel))
     Dim ValidationResult = ValidateLocalTable(UseMasterDatabase)
     If Not ValidationResult.Success Then
-      Return ValidationResult.ToServerReplyContext
+      Return New ServerLKModelReplyContext(Of LKRemissionModel) With {.Success = False, .ErrorContext = ValidationResult.ErrorContext}
     End If
     Dim TableName As String = "tblRemission"
     If UseMasterDatabase Then
