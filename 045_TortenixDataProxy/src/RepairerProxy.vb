@@ -427,6 +427,10 @@ inner join tblContact on tblContact.ContactID=RepairerID"
             rtnval.Success = False
             rtnval.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             rtnval.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            searchSQLCmd.Dispose()
+            updateSQLCmd.Dispose()
+            InsertSQLCmd.Dispose()
         End Try
 
         Return rtnval
@@ -611,7 +615,7 @@ inner join tblContact on tblContact.ContactID=RepairerID"
         Dim rtnval As ServerLKModelReplyContext(Of LKRepairerModel)
 
         Dim ReplyP As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If Not ReplyP.Success Then Return ReplyP.ToServerReplyContext
+        If Not ReplyP.Success Then Return New ServerLKModelReplyContext(Of LKRepairerModel) With {.Success = False, .ErrorContext = ReplyP.ErrorContext}
 
         Dim TableName As String = "tblRepairer"
         If UseMasterDatabase Then TableName &= "Master"
