@@ -285,6 +285,10 @@ Public Class ReportCommentCategoryProxy
             RC.Success = False
             RC.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             RC.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SelectCMD.Dispose()
+            UpdateCMD.Dispose()
+            NewCMD.Dispose()
         End Try
 
         Return RC
@@ -454,7 +458,7 @@ Public Class ReportCommentCategoryProxy
     Public Async Function ReportCommentCategoryLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Models.ServerLKModelReplyContext(Of Tortenix.Models.LKReportCommentCategoryModel))
         Dim ValidateReply = ValidateLocalTable(UseMasterDatabase)
         If Not ValidateReply.Success Then
-            Return ValidateReply.ToServerReplyContext
+            Return New Tortenix.Models.ServerLKModelReplyContext(Of Tortenix.Models.LKReportCommentCategoryModel) With {.Success = False, .ErrorContext = ValidateReply.ErrorContext}
         End If
         Dim TableName As String = "tblReportCommentCategory"
         If UseMasterDatabase = True Then
