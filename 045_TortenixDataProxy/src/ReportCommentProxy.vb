@@ -261,6 +261,10 @@ Public Class ReportCommentProxy
       tmpReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
       ' The connection string is added so the error shows which database file was in use.
       tmpReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabaseConnection.ConnectionString
+    Finally
+      CheckForDataCommand.Dispose()
+      UpdateDataCommand.Dispose()
+      InsertDataCommand.Dispose()
     End Try
     Return tmpReply
   End Function 'UpdateReportCommentListToSync()
