@@ -300,6 +300,10 @@ Public Class ReportDisciplineCommentProxy
             rctx.Success = False
             rctx.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             rctx.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            reccmd.Dispose()
+            updatecmd.Dispose()
+            insertcmd.Dispose()
         End Try
         Return rctx
     End Function
@@ -433,7 +437,7 @@ Public Class ReportDisciplineCommentProxy
         Dim vctx As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
 
         If vctx.Success = False Then
-            Return vctx.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKReportDisciplineCommentModel) With {.Success = False, .ErrorContext = vctx.ErrorContext}
         End If
 
         Dim ModelTypeName As String = "tblReportDisciplineComment"
