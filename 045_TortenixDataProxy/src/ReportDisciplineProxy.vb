@@ -265,6 +265,10 @@ Public Class ReportDisciplineProxy
             ServerCtx.Success = False
             ServerCtx.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             ServerCtx.ErrorContext.AdditionalInformation = $"Connection String : {LocalDatabase.LocalDatabaseConnection.ConnectionString}"
+        Finally
+            LocalCheckCmd.Dispose()
+            LocalUpdateCmd.Dispose()
+            LocalInsertCmd.Dispose()
         End Try
         Return ServerCtx
     End Function
