@@ -353,6 +353,10 @@ Public Class ReportDisciplineTechniqueProxy
                 rtn.Success = False
                 rtn.ErrorContext = ProxyHelper.GetErrorContext(LocalException, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 rtn.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+            Finally
+                cmd.Dispose()
+                upd.Dispose()
+                ins.Dispose()
             End Try
         Else
             rtn = TableValidationRtn.ToServerReplyContext
@@ -530,7 +534,7 @@ Public Class ReportDisciplineTechniqueProxy
                 End Try
             End Using
         Else
-            Return TableValidationRtn.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKReportDisciplineTechniqueModel) With {.Success = False, .ErrorContext = TableValidationRtn.ErrorContext}
         End If
 
     End Function
