@@ -332,6 +332,10 @@ Public Class ReportLevelProxy
 				retval.Success = False
 				retval.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 				retval.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+			Finally
+				LocaldatabaseSelectCommand.Dispose()
+				LocaldatabaseUpdateCommand.Dispose()
+				LocaldatabaseInsertCommand.Dispose()
 			End Try
 			Return retval
 
@@ -548,7 +552,7 @@ Public Class ReportLevelProxy
 			End Using
 			Return objret
 		Else
-			Return valret.ToServerReplyContext()
+			Return New ServerLKModelReplyContext(Of LKReportLevelModel) With {.Success = False, .ErrorContext = valret.ErrorContext}
 		End If
 
 	End Function
