@@ -361,6 +361,10 @@ Public Class ReportTechniqueCategoryProxy
             ReplyContext.Success = False
             ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SelectCommand.Dispose()
+            UpdateCommand.Dispose()
+            InsertCommand.Dispose()
         End Try
 
         Return ReplyContext
@@ -606,7 +610,7 @@ Public Class ReportTechniqueCategoryProxy
 
 
         Else
-            Return ValidateRC.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKReportTechniqueCategoryModel) With {.Success = False, .ErrorContext = ValidateRC.ErrorContext}
         End If
 
     End Function
