@@ -360,6 +360,10 @@ Public Class ReportTechniqueLevelProxy
             rtn.Success = False
             rtn.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
             rtn.ErrorContext.AdditionalInformation = "Connection String : " + LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SQLConfirmExistsCheck.Dispose()
+            SQLUpdate.Dispose()
+            SQLInsert.Dispose()
         End Try
         Return rtn
 
@@ -545,7 +549,7 @@ Public Class ReportTechniqueLevelProxy
 
         Dim validTableResp = ValidateLocalTable(UseMasterDatabase)
         If Not validTableResp.Success Then
-            Return validTableResp.ToServerReplyContext()
+            Return New ServerLKModelReplyContext(Of LKReportTechniqueLevelModel) With {.Success = False, .ErrorContext = validTableResp.ErrorContext}
         End If
 
         Dim TargetTableName As String = "tblReportTechniqueLevel"
