@@ -268,6 +268,10 @@ Public Class ReportTechniqueProxy
    rCtx.Success = False
    rCtx.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
    rCtx.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+  Finally
+   RecordCheckCommand.Dispose()
+   UpdateCommand.Dispose()
+   InsertCommand.Dispose()
   End Try
 
   Return rCtx
@@ -432,7 +436,7 @@ Public Class ReportTechniqueProxy
 
   Dim ValidateCtx As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
   If Not ValidateCtx.Success Then
-   Return ValidateCtx.ToServerReplyContext
+   Return New ServerLKModelReplyContext(Of LKReportTechniqueModel) With {.Success = False, .ErrorContext = ValidateCtx.ErrorContext}
   End If
   Dim TableName As String = "tblReportTechnique"
   If UseMasterDatabase Then
