@@ -248,6 +248,10 @@ Public Class ResourceCategoryProxy
             ContextRet.Success = False
             ContextRet.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
             ContextRet.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            CheckCommand.Dispose()
+            UpdateCommand.Dispose()
+            InsertCommand.Dispose()
         End Try
 
         Return ContextRet
@@ -435,7 +439,7 @@ Public Class ResourceCategoryProxy
                 cmd.Dispose()
             End Try
         Else
-            Return TableValidRet.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKResourceCategoryModel) With {.Success = False, .ErrorContext = TableValidRet.ErrorContext}
         End If
 
     End Function
