@@ -390,6 +390,10 @@ Public Class ResourceGroupProxy
             scReturn.Success = False
             scReturn.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             scReturn.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SqliteCommandGet.Dispose()
+            SqliteCommandUpdate.Dispose()
+            SqliteCommandInsert.Dispose()
         End Try
 
         Return scReturn
