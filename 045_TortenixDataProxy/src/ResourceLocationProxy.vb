@@ -269,6 +269,10 @@ Public Class ResourceLocationProxy
                 objReply.Success = False
                 objReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 objReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+            Finally
+                sqlcheck.Dispose()
+                sqlupdate.Dispose()
+                sqlinsert.Dispose()
             End Try
             Return objReply
         Else
@@ -455,7 +459,7 @@ Public Class ResourceLocationProxy
             End Using
             Return objReply
         End If
-        Return objValidateTableResponse.ToServerReplyContext
+        Return New ServerLKModelReplyContext(Of LKResourceLocationModel) With {.Success = False, .ErrorContext = objValidateTableResponse.ErrorContext}
     End Function
 
 End Class
