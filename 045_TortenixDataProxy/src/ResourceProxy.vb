@@ -496,6 +496,10 @@ left join tblResourceType on tblResourceType.ResourceType=tblResource.ResourceTy
       ' This catch covers failures outside the per-record handlers, such as the reader or loop
       ' itself, and records the connection string rather than a command.
       rtn.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+    Finally
+      CheckRecordExists.Dispose()
+      UpdateRecord.Dispose()
+      InsertRecord.Dispose()
     End Try
     Return rtn
   End Function
@@ -658,7 +662,7 @@ left join tblResourceType on tblResourceType.ResourceType=tblResource.ResourceTy
         End Try
       End Using
     Else
-      Return validation.ToServerReplyContext
+      Return New ServerLKModelReplyContext(Of LKResourceModel) With {.Success = False, .ErrorContext = validation.ErrorContext}
     End If
   End Function
 
