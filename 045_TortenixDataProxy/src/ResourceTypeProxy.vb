@@ -324,6 +324,10 @@ Public Class ResourceTypeProxy
             ServerReply.Success = False
             ServerReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             ServerReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            cmdCheck.Dispose()
+            cmdUpdate.Dispose()
+            cmdInsert.Dispose()
         End Try
 
         Return ServerReply
@@ -509,7 +513,7 @@ Public Class ResourceTypeProxy
             End Using
             Return RVal
         Else
-            Return m.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKResourceTypeModel) With {.Success = False, .ErrorContext = m.ErrorContext}
         End If
     End Function
 
