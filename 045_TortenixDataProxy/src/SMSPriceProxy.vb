@@ -271,6 +271,10 @@ Public Class SMSPriceProxy
             ' This only catches failures outside the per-command handlers, so the connection
             ' string is attached in place of a command dump.
             rVal.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            sqlSelect.Dispose()
+            sqlUpdate.Dispose()
+            sqlInsert.Dispose()
         End Try
         Return rVal
     End Function
@@ -416,7 +420,7 @@ Public Class SMSPriceProxy
     Public Async Function SMSPriceLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKSMSPriceModel))
         Dim TableValidated = ValidateLocalTable(UseMasterDatabase)
         If Not TableValidated.Success Then
-            Return TableValidated.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKSMSPriceModel) With {.Success = False, .ErrorContext = TableValidated.ErrorContext}
         End If
         Dim tblName As String = "tblSMSPrice"
         If UseMasterDatabase Then
