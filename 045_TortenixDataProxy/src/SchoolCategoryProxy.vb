@@ -253,6 +253,10 @@ Public Class SchoolCategoryProxy
       ExecReply.Success = False
       ExecReply.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
       ExecReply.ErrorContext.AdditionalInformation = $"Connection String : {LocalDatabase.LocalDatabaseConnection.ConnectionString}"
+    Finally
+      LocalSelectCommand.Dispose()
+      LocalUpdateCommand.Dispose()
+      LocalInsertCommand.Dispose()
     End Try
     Return ExecReply
   End Function
@@ -409,7 +413,7 @@ Public Class SchoolCategoryProxy
   Public Async Function SchoolCategoryLookupItemAsync(ByVal ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKSchoolCategoryModel))
     Dim LocalTableValidation As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
     If Not LocalTableValidation.Success Then
-      Return LocalTableValidation.ToServerReplyContext
+      Return New ServerLKModelReplyContext(Of LKSchoolCategoryModel) With {.Success = False, .ErrorContext = LocalTableValidation.ErrorContext}
     End If
     Dim LocalTableName As String = "tblSchoolCategory"
     If UseMasterDatabase Then
