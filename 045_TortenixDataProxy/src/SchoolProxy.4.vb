@@ -202,6 +202,10 @@ Partial Public Class SchoolProxy
             ' Outside the per-command handlers no single command is at fault, so the connection
             ' string is recorded instead.
             ServerReplyContextOUT.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            sqlCMD.Dispose()
+            sqlCMDUpdate.Dispose()
+            sqlCMDInsert.Dispose()
         End Try
 
         Return ServerReplyContextOUT
