@@ -145,7 +145,7 @@ Partial Public Class SchoolProxy
     Public Async Function SchoolLookupItemAsync(ByVal ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKSchoolModel))
         Dim TokenReply = Me.ValidateLocalTable(UseMasterDatabase)
         If TokenReply.Success = False Then
-            Return TokenReply.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKSchoolModel) With {.Success = False, .ErrorContext = TokenReply.ErrorContext}
         End If
 
         Dim DestinationTable As String = "tblSchool"
