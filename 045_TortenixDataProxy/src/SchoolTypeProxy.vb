@@ -212,6 +212,10 @@ Public Class SchoolTypeProxy
 			rst.Success = False
 			rst.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString)
 			rst.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+		Finally
+			cmdFind.Dispose()
+			cmdUpdate.Dispose()
+			cmdInsert.Dispose()
 		End Try
 		Return rst
 	End Function
@@ -351,7 +355,7 @@ Public Class SchoolTypeProxy
 	Public Async Function SchoolTypeLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKSchoolTypeModel))
 		Dim vlt As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
 		If vlt.Success = False Then
-			Return vlt.ToServerReplyContext()
+			Return New ServerLKModelReplyContext(Of LKSchoolTypeModel) With {.Success = False, .ErrorContext = vlt.ErrorContext}
 		End If
 		Dim TableName As String = "tblSchoolType"
 		If UseMasterDatabase = True Then
