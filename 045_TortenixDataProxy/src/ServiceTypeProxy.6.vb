@@ -251,6 +251,10 @@ Partial Public Class ServiceTypeProxy
             returnContext.Success = False
             returnContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             returnContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            updateRecordCheckCommand.Dispose()
+            updateCommand.Dispose()
+            insertCommand.Dispose()
         End Try
 
         ' Reached after the loop completes, or after an insert failure has ended it early.
