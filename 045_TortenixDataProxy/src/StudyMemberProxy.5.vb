@@ -213,6 +213,10 @@ Partial Public Class StudyMemberProxy
             serverReplyContext.Success = False
             serverReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             serverReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            comSelect.Dispose()
+            comUpdate.Dispose()
+            comInsert.Dispose()
         End Try
 
         Return serverReplyContext
