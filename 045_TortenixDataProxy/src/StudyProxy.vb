@@ -392,6 +392,10 @@ Public Class StudyProxy
 			RC.Success = False
 			RC.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
 			RC.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+		Finally
+			checkCount.Dispose()
+			updateCmd.Dispose()
+			InsertCMD.Dispose()
 		End Try
 
 		Return RC
@@ -571,7 +575,7 @@ Public Class StudyProxy
 			End Using
 			Return src
 		Else
-			Return sorc.ToServerReplyContext
+			Return New ServerLKModelReplyContext(Of LKStudyModel) With {.Success = False, .ErrorContext = sorc.ErrorContext}
 		End If
 	End Function
 
