@@ -295,6 +295,10 @@ Public Class SubjectProxy
             vSRC.Success = False
             vSRC.ErrorContext = ProxyHelper.GetErrorContext(vException, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             vSRC.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            vGetRecordSQLCmd.Dispose()
+            vUpdateSQLCmd.Dispose()
+            vInssertSQLCmd.Dispose()
         End Try
 
         Return vSRC
@@ -484,7 +488,7 @@ Public Class SubjectProxy
             End Using
             Return vLKSRC
         Else
-            Return vValidateSRC.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKSubjectModel) With {.Success = False, .ErrorContext = vValidateSRC.ErrorContext}
         End If
     End Function
 
