@@ -332,6 +332,10 @@ Public Class TaskResultProxy
                 ' The outer catch covers failures outside the per-command catches, such as
                 ' building or opening a command.
                 ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+            Finally
+                selectSQLiteCommand.Dispose()
+                updateSQLiteCommand.Dispose()
+                insertSQLiteCommand.Dispose()
             End Try
         Else
             ReplyContext = validateReply.ToServerReplyContext
@@ -575,7 +579,7 @@ Public Class TaskResultProxy
                 End Try
             End Using
         Else
-            ReplyContext = validateReply.ToServerReplyContext
+            ReplyContext = New ServerLKModelReplyContext(Of LKTaskResultModel) With {.Success = False, .ErrorContext = validateReply.ErrorContext}
         End If
 
         Return ReplyContext
