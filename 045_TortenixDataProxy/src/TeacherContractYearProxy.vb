@@ -613,6 +613,10 @@ Public Class TeacherContractYearProxy
                 Next
             Catch ex As Exception
                 ret.Success = False : ret.ErrorContext = GetErrorContext(ex, Reflection.MethodBase.GetCurrentMethod.ToString) : ret.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+            Finally
+                Check.Dispose()
+                coupdate.Dispose()
+                coupsert.Dispose()
             End Try
 
             '/ Return
@@ -827,7 +831,7 @@ Public Class TeacherContractYearProxy
             End Using
         Else
             '/ Return
-            Return TableExists.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKTeacherContractYearModel) With {.Success = False, .ErrorContext = TableExists.ErrorContext}
         End If
 
 
