@@ -222,6 +222,10 @@ Public Class TeacherFTEProxy
          Result.Success = False
          Result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
          Result.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+      Finally
+         SelectCmd.Dispose()
+         UpdateCmd.Dispose()
+         InsertCmd.Dispose()
       End Try
       Return Result
    End Function
@@ -278,6 +282,8 @@ Public Class TeacherFTEProxy
             Result.Success = False
             Result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             Result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(DeleteCmd)
+         Finally
+            DeleteCmd.Dispose()
          End Try
       Else
          Dim DeleteCmd As New SqliteCommand("Update " & TableNameToUse & " Set RecordDeleted = 1 where [TeacherFTE] In (" & GuidList & ")", LocalDatabase.LocalDatabaseConnection)
@@ -288,6 +294,8 @@ Public Class TeacherFTEProxy
             Result.Success = False
             Result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             Result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(DeleteCmd)
+         Finally
+            DeleteCmd.Dispose()
          End Try
       End If
       Return Result
@@ -333,7 +341,7 @@ Public Class TeacherFTEProxy
       Dim rpValidate As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
       Dim TableNameToUse As String = "tblTeacherFTE"
       If UseMasterDatabase Then TableNameToUse = TableNameToUse + "Master"
-      If rpValidate.Success = False Then Return rpValidate.ToServerReplyContext
+      If rpValidate.Success = False Then Return New ServerLKModelReplyContext(Of LKTeacherFTEModel) With {.Success = False, .ErrorContext = rpValidate.ErrorContext}
       Dim Result As New ServerLKModelReplyContext(Of LKTeacherFTEModel)
       Using Cmd As New SqliteCommand(String.Format(LookupSQL(UseMasterDatabase) + " where TeacherFTE = '{0}' and " & TableNameToUse & ".RecordDeleted=0 ", ID.ToString), LocalDatabase.LocalDatabaseConnection)
          Try
