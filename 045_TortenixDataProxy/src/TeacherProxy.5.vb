@@ -200,6 +200,10 @@ Partial Public Class TeacherProxy
             returnContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             returnContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
 
+        Finally
+            selectCmd.Dispose()
+            updCommand.Dispose()
+            insCommand.Dispose()
         End Try
         Return returnContext
     End Function
