@@ -122,7 +122,7 @@ Partial Public Class TeacherProxy
     Public Async Function TeacherLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKTeacherModel))
         Dim OperationResult As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If OperationResult.Success = False Then
-            Return OperationResult.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKTeacherModel) With {.Success = False, .ErrorContext = OperationResult.ErrorContext}
         End If
         Dim tableName As String = "tblTeacher"
         If UseMasterDatabase Then tableName += "Master"
