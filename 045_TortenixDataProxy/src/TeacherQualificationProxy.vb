@@ -229,6 +229,10 @@ Public Class TeacherQualificationProxy
             retVal.Success = False
             retVal.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
             retVal.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            selectSQL.Dispose()
+            updateSQL.Dispose()
+            insertsql.Dispose()
         End Try
 
         Return retVal
@@ -376,7 +380,7 @@ Public Class TeacherQualificationProxy
                 End Try
             End Using
         Else
-            Return vReply.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKTeacherQualificationModel) With {.Success = False, .ErrorContext = vReply.ErrorContext}
         End If
     End Function
     Public Async Function TeacherQualificationLookupByTeacherIDAsync(ByVal TeacherID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerModelListReplyContext(Of LKTeacherQualificationModel))
