@@ -331,6 +331,10 @@ Public Class TortenixFormItemProxy
             ' show which database file was in use.
             rm.Success = False : rm.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             rm.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            sqlSelect.Dispose()
+            sqlInsert.Dispose()
+            sqlUpdate.Dispose()
         End Try
         Return rm
     End Function
@@ -471,7 +475,7 @@ Public Class TortenixFormItemProxy
 
     Public Async Function TortenixFormItemLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKTortenixFormItemModel))
         Dim vr As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If Not vr.Success Then Return vr.ToServerReplyContext()
+        If Not vr.Success Then Return New ServerLKModelReplyContext(Of LKTortenixFormItemModel) With {.Success = False, .ErrorContext = vr.ErrorContext}
         Dim TableName As String = "tblTortenixFormItem"
         If UseMasterDatabase Then TableName += "Master"
 
