@@ -229,6 +229,10 @@ Public Class TortenixFormProxy
             ReplyContext.Success = False
             ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(Ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SelectCommand.Dispose()
+            UpdateCommand.Dispose()
+            InsertCommand.Dispose()
         End Try
         Return ReplyContext
     End Function
@@ -357,7 +361,7 @@ Public Class TortenixFormProxy
 
     Public Async Function TortenixFormLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKTortenixFormModel))
         Dim ValidateRC As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If Not ValidateRC.Success Then Return ValidateRC.ToServerReplyContext
+        If Not ValidateRC.Success Then Return New ServerLKModelReplyContext(Of LKTortenixFormModel) With {.Success = False, .ErrorContext = ValidateRC.ErrorContext}
         Dim TableName = "tblTortenixForm"
         If UseMasterDatabase Then TableName &= "Master"
         Dim ReplyContext As New ServerLKModelReplyContext(Of LKTortenixFormModel)
