@@ -180,6 +180,10 @@ Partial Public Class TuitionApplicantProxy
             updateProcessTuitionApplicantReply.Success = False
             updateProcessTuitionApplicantReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             updateProcessTuitionApplicantReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            updateCheck.Dispose()
+            updateCommand.Dispose()
+            insertCommand.Dispose()
         End Try
         ' The reply is returned here after the whole list is processed, after Exit For, or after
         ' the outer catch.
