@@ -131,7 +131,7 @@ Partial Public Class TuitionApplicantProxy
 
     Public Async Function TuitionApplicantLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKTuitionApplicantModel))
         Dim TableValidate = ValidateLocalTable(UseMasterDatabase)
-        If TableValidate.Success = False Then Return TableValidate.ToServerReplyContext
+        If TableValidate.Success = False Then Return New ServerLKModelReplyContext(Of LKTuitionApplicantModel) With {.Success = False, .ErrorContext = TableValidate.ErrorContext}
 
         Dim TableName As String = "tblTuitionApplicant"
         If UseMasterDatabase Then TableName &= "Master"
