@@ -474,6 +474,10 @@ left join tblActivityPlan on tblActivityPlan.ActivityPlan=tblTuitionBilling.Acti
                 cmdReply.Success = False
                 cmdReply.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodInfo.GetCurrentMethod.ToString)
                 cmdReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+            Finally
+                cmdSelect.Dispose()
+                cmdUpdate.Dispose()
+                cmdInsert.Dispose()
             End Try
             Return cmdReply
         Else
