@@ -141,6 +141,10 @@ Partial Public Class UserGroupProxy
             lResult.Success = False
             lResult.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             lResult.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SelectCmd.Dispose()
+            UpdateCmd.Dispose()
+            InsertCmd.Dispose()
         End Try
 
         Return lResult
