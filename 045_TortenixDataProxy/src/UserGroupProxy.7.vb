@@ -8,7 +8,7 @@ Partial Public Class UserGroupProxy
     <DebuggerStepThrough>
     Public Async Function UserGroupLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKUserGroupModel))
         Dim vrn = ValidateLocalTable(UseMasterDatabase)
-        If Not vrn.Success Then Return vrn.ToServerReplyContext()
+        If Not vrn.Success Then Return New ServerLKModelReplyContext(Of LKUserGroupModel) With {.Success = False, .ErrorContext = vrn.ErrorContext}
         Dim tableName As String = "tblUserGroup"
         If UseMasterDatabase Then tableName &= "Master"
         Dim lResult As New ServerLKModelReplyContext(Of LKUserGroupModel)
