@@ -304,6 +304,10 @@ Public Class UserGroupRightProxy
             cmd.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
             cmd.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
             Return cmd
+        Finally
+            cmdCheckIfExist.Dispose()
+            cmdUpdate.Dispose()
+            cmdInsert.Dispose()
         End Try
 
         Return cmd
@@ -449,7 +453,7 @@ Public Class UserGroupRightProxy
     Public Async Function UserGroupRightLookupItemAsync(ByVal ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKUserGroupRightModel))
 
         Dim lkcmd = ValidateLocalTable(UseMasterDatabase)
-        If Not lkcmd.Success Then Return lkcmd.ToServerReplyContext
+        If Not lkcmd.Success Then Return New ServerLKModelReplyContext(Of LKUserGroupRightModel) With {.Success = False, .ErrorContext = lkcmd.ErrorContext}
 
         Dim strTableName As String = "tblUserGroupRight"
         If UseMasterDatabase = True Then strTableName &= "Master"
