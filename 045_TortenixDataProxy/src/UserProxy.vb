@@ -395,6 +395,10 @@ Public Class UserProxy
             ReplyContext.Success = False
             ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
             ReplyContext.ErrorContext.AdditionalInformation = $"Connection String : {LocalDatabase.LocalDatabaseConnection.ConnectionString}"
+        Finally
+            selcmd.Dispose()
+            updCmd.Dispose()
+            insCmd.Dispose()
         End Try
 
 
@@ -589,7 +593,7 @@ Public Class UserProxy
         Dim rc = Me.ValidateLocalTable(UseMasterDatabase)
 
         If Not rc.Success Then
-            Return rc.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKUserModel) With {.Success = False, .ErrorContext = rc.ErrorContext}
         End If
 
         Dim DataObjectName = "tblUser"
