@@ -215,6 +215,10 @@ Public Class UserRightProxy
             cmd.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
             cmd.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
             Return cmd
+        Finally
+            cmdCheckIfExist.Dispose()
+            cmdUpdate.Dispose()
+            cmdInsert.Dispose()
         End Try
 
         Return cmd
