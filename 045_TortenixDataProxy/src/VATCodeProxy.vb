@@ -246,6 +246,10 @@ Public Class VATCodeProxy
             vReply.Success = False
             vReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString())
             vReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            vCheckCommand.Dispose()
+            vInsertCommand.Dispose()
+            vUpdateCommand.Dispose()
         End Try
         Return vReply
     End Function
@@ -399,7 +403,7 @@ Public Class VATCodeProxy
     Public Async Function VATCodeLookupItemAsync(ByVal ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKVATCodeModel))
         Dim vValidateReply As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If vValidateReply.Success = False Then
-            Return vValidateReply.ToServerReplyContext()
+            Return New ServerLKModelReplyContext(Of LKVATCodeModel) With {.Success = False, .ErrorContext = vValidateReply.ErrorContext}
         End If
 
         Dim vTableName As String = "tblVATCode"
