@@ -236,6 +236,10 @@ Public Class VenueRoomProxy
             sr.Success = False
             sr.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             sr.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            SearchSQLiteCommand.Dispose()
+            UpdateSQLiteCommand.Dispose()
+            InsertSQLiteCommand.Dispose()
         End Try
         Return sr
 
@@ -406,7 +410,7 @@ Public Class VenueRoomProxy
 
             Return cmd
         Else
-            Return Validation.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKVenueRoomModel) With {.Success = False, .ErrorContext = Validation.ErrorContext}
         End If
     End Function
 
