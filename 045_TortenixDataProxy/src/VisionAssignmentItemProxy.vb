@@ -365,6 +365,10 @@ Public Class VisionAssignmentItemProxy
             ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString())
             ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
 
+        Finally
+            sqlCommCheck.Dispose()
+            sqlCommUpdate.Dispose()
+            sqlCommInsert.Dispose()
         End Try
         Return ReplyContext
     End Function
