@@ -161,6 +161,10 @@ Partial Public Class VisionAssignmentProxy
             replyContext.Success = False
             replyContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             replyContext.ErrorContext.AdditionalInformation = String.Concat("Connection String : ", LocalDatabase.LocalDatabaseConnection.ConnectionString)
+        Finally
+            localPathCheck.Dispose()
+            UpdatelocalPath.Dispose()
+            InsertlocalPath.Dispose()
         End Try
         Return replyContext
     End Function
