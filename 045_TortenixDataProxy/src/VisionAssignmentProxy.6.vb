@@ -116,7 +116,7 @@ Partial Public Class VisionAssignmentProxy
     Public Async Function VisionAssignmentLookupItemAsync(ByVal ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKVisionAssignmentModel))
         Dim oValidateReply = ValidateLocalTable(UseMasterDatabase)
         If oValidateReply.Success = False Then
-            Return oValidateReply.ToServerReplyContext()
+            Return New ServerLKModelReplyContext(Of LKVisionAssignmentModel) With {.Success = False, .ErrorContext = oValidateReply.ErrorContext}
         End If
         Dim tableName As String = "tblVisionAssignment"
         If UseMasterDatabase = True Then
