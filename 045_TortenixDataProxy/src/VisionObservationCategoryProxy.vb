@@ -334,6 +334,10 @@ ByVal Offset As Integer, ByVal Take As Integer, Optional UseMaster As Boolean = 
             Reply.Success = False
             Reply.ErrorContext = GetErrorContext(e, System.Reflection.MethodBase.GetCurrentMethod.ToString())
             Reply.ErrorContext.AdditionalInformation = ("Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString)
+        Finally
+            SelectCommand.Dispose()
+            UpdateCommand.Dispose()
+            InsertCommand.Dispose()
         End Try
         Return Reply
     End Function
@@ -487,7 +491,7 @@ ByVal Offset As Integer, ByVal Take As Integer, Optional UseMaster As Boolean = 
     Public Async Function VisionObservationCategoryLookupItemAsync(ByVal ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKVisionObservationCategoryModel))
         Dim ValidateResponse As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If Not ValidateResponse.Success Then
-            Return ValidateResponse.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKVisionObservationCategoryModel) With {.Success = False, .ErrorContext = ValidateResponse.ErrorContext}
         End If
         Dim VisionObservationCategoryTableName As String = "tblVisionObservationCategory"
         If UseMasterDatabase = True Then VisionObservationCategoryTableName = VisionObservationCategoryTableName & "Master"
