@@ -304,6 +304,10 @@ Public Class VisionObservationCategoryResponseProxy
             ServerReply.Success = False
             ServerReply.ErrorContext = GetErrorContext(xEx, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             ServerReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            CheckCMD.Dispose()
+            UpdateCMD.Dispose()
+            InsertCMD.Dispose()
         End Try
         Return ServerReply
     End Function
