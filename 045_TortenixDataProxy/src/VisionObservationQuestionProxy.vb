@@ -408,6 +408,10 @@ Public Class VisionObservationQuestionProxy
             sqlreply.Success = False
             sqlreply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             sqlreply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            updateCmd.Dispose()
+            updateDetailCmd.Dispose()
+            insertCmd.Dispose()
         End Try
         Return sqlreply
 
@@ -574,7 +578,7 @@ Public Class VisionObservationQuestionProxy
     Public Async Function VisionObservationQuestionLookupItemAsync(ByVal ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKVisionObservationQuestionModel))
 
         Dim svrTableValidated = ValidateLocalTable(UseMasterDatabase)
-        If Not svrTableValidated.Success Then Return svrTableValidated.ToServerReplyContext()
+        If Not svrTableValidated.Success Then Return New ServerLKModelReplyContext(Of LKVisionObservationQuestionModel) With {.Success = False, .ErrorContext = svrTableValidated.ErrorContext}
 
         Dim sLocalTableName = "tblVisionObservationQuestion"
         If UseMasterDatabase Then
