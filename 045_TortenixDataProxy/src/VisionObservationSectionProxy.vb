@@ -338,6 +338,10 @@ Public Class VisionObservationSectionProxy
             ' Failures outside the per-command handlers are reported together with the connection
             ' string.
             result.ErrorContext.AdditionalInformation = $"Connection String : {LocalDatabase.LocalDatabaseConnection.ConnectionString}"
+        Finally
+            CheckCommand.Dispose()
+            UpdateCommand.Dispose()
+            InsertCommand.Dispose()
         End Try
 
         Return result
@@ -479,7 +483,7 @@ Public Class VisionObservationSectionProxy
     Public Async Function VisionObservationSectionLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKVisionObservationSectionModel))
 
         Dim TableValidation As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If TableValidation.Success = False Then Return TableValidation.ToServerReplyContext
+        If TableValidation.Success = False Then Return New ServerLKModelReplyContext(Of LKVisionObservationSectionModel) With {.Success = False, .ErrorContext = TableValidation.ErrorContext}
 
         Dim TableName As String = "tblVisionObservationSection"
         If UseMasterDatabase Then TableName &= "Master"
