@@ -374,6 +374,10 @@ Public Class VisionObservationSectionResponseProxy
                 ' This catch handles failures outside the per-command handlers, such as
                 ' enumerating the list, and records the connection string for diagnosis.
                 sr.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+            Finally
+                SelectSQL.Dispose()
+                UpdateSQL.Dispose()
+                InsertSQL.Dispose()
             End Try
             Return sr
         End If
@@ -550,7 +554,7 @@ Public Class VisionObservationSectionResponseProxy
             End Using
             Return srv
         Else
-            Return vos.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKVisionObservationSectionResponseModel) With {.Success = False, .ErrorContext = vos.ErrorContext}
         End If
     End Function
 
