@@ -399,7 +399,7 @@ Public Class VisionPeriodProxy
                 End Try
             End Using
         Else
-            Return rc.ToServerReplyContext
+            Return New Tortenix.Models.ServerLKModelReplyContext(Of Tortenix.Models.LKVisionPeriodModel) With {.Success = False, .ErrorContext = rc.ErrorContext}
         End If
     End Function
 
