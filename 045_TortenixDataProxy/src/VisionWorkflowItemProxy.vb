@@ -381,6 +381,10 @@ Public Class VisionWorkflowItemProxy
                 SRC.Success = False
                 SRC.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
                 SRC.ErrorContext.AdditionalInformation = $"Connection String : { LocalDatabase.LocalDatabaseConnection.ConnectionString}"
+            Finally
+                checkCMD.Dispose()
+                updateCMD.Dispose()
+                insertCMD.Dispose()
             End Try
             Return SRC
         Else
