@@ -212,6 +212,10 @@ Public Sub New()
       sc.Success = False
       sc.ErrorContext = GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
       sc.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+    Finally
+      scmdselect.Dispose()
+      scmdupdate.Dispose()
+      scmdinsert.Dispose()
     End Try
 
     Return sc
@@ -335,7 +339,7 @@ Public Sub New()
   End Function
   Public Async Function VisionWorkflowLookupItemAsync(ByVal ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKVisionWorkflowModel))
     Dim rc As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-    If rc.Success = False Then Return rc.ToServerReplyContext
+    If rc.Success = False Then Return New ServerLKModelReplyContext(Of LKVisionWorkflowModel) With {.Success = False, .ErrorContext = rc.ErrorContext}
     Dim tn As String = "tblVisionWorkflow"
     If UseMasterDatabase = True Then tn &= "Master"
 
