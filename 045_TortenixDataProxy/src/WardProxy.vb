@@ -269,6 +269,10 @@ Public Class WardProxy
             toReturn.Success = False
             toReturn.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
             toReturn.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            recordExistCmd.Dispose()
+            updateCmd.Dispose()
+            insertCmd.Dispose()
         End Try
         'Return outcome
         Return toReturn
@@ -428,7 +432,7 @@ Public Class WardProxy
         'Validate the local table
         Dim vReturn = ValidateLocalTable(UseMasterDatabase)
         If vReturn.Success = False Then
-            Return vReturn.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKWardModel) With {.Success = False, .ErrorContext = vReturn.ErrorContext}
         End If
         'Get the TableName
         Dim tableName As String = "tblWard"
