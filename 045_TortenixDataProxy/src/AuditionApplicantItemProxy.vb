@@ -598,6 +598,10 @@ Public Class AuditionApplicantItemProxy
       RVal.ErrorContext = GetErrorContext(exErrorContext, System.Reflection.MethodBase.GetCurrentMethod.ToString)
       RVal.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
 
+    Finally
+      SQLPresent.Dispose()
+      SQLUpdate.Dispose()
+      SQLInsert.Dispose()
     End Try
 
     Return RVal
@@ -689,7 +693,7 @@ Public Class AuditionApplicantItemProxy
         rvValue.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
         rvValue.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(sqlCommand)
       Finally
-
+        sqlCommand.Dispose()
       End Try
 
     Else
@@ -705,7 +709,7 @@ Public Class AuditionApplicantItemProxy
         rvValue.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
         rvValue.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(sqlCommand)
       Finally
-
+        sqlCommand.Dispose()
       End Try
 
     End If
