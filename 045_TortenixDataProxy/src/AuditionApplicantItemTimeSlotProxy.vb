@@ -444,7 +444,7 @@ Public Class AuditionApplicantItemTimeSlotProxy
 
     Public Async Function AuditionApplicantItemTimeSlotLookupItemAsync(ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKAuditionApplicantItemTimeSlotModel))
         Dim ValidatedReply = ValidateLocalTable(UseMasterDatabase)
-        If Not ValidatedReply.Success Then Return ValidatedReply.ToServerReplyContext
+        If Not ValidatedReply.Success Then Return New ServerLKModelReplyContext(Of LKAuditionApplicantItemTimeSlotModel) With {.Success = False, .ErrorContext = ValidatedReply.ErrorContext}
         Dim LocalTableName = "tblAuditionApplicantItemTimeSlot"
         If UseMasterDatabase Then LocalTableName &= "Master"
         Dim Model = New ServerLKModelReplyContext(Of LKAuditionApplicantItemTimeSlotModel)
