@@ -207,6 +207,10 @@ Partial Public Class AuditionApplicantProxy
             lvServerReply.Success = False
             lvServerReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             lvServerReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            lvCheckCmd.Dispose()
+            lvUpdateCmd.Dispose()
+            lvInsertCmd.Dispose()
         End Try
         ' The same reply object is returned whether the loop finished or stopped at a failed
         ' insert. Success is set only by the failure paths here.
