@@ -279,6 +279,10 @@ Public Class AuditionEvidenceProxy : Inherits TortenixBaseProxy
 			Reply.Success = False
 			Reply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
 			Reply.ErrorContext.AdditionalInformation = $"Connection String : {LocalDatabase.LocalDatabaseConnection.ConnectionString}"
+		Finally
+			CheckSQL.Dispose()
+			UpdateSQL.Dispose()
+			InsertSQL.Dispose()
 		End Try
 
 		Return Reply
@@ -424,7 +428,7 @@ Public Class AuditionEvidenceProxy : Inherits TortenixBaseProxy
 	Public Async Function AuditionEvidenceLookupItemAsync(ByVal ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKAuditionEvidenceModel))
 		Dim CheckList = ValidateLocalTable(UseMasterDatabase)
 		If CheckList.Success = False Then
-			Return CheckList.ToServerReplyContext
+			Return New ServerLKModelReplyContext(Of LKAuditionEvidenceModel) With {.Success = False, .ErrorContext = CheckList.ErrorContext}
 		End If
 		Dim TableName = "tblAuditionEvidence"
 		If UseMasterDatabase Then
