@@ -238,7 +238,7 @@ Public Class AuditionExamBoardProxy
                     insc.Parameters.AddWithValue("@Audition", syncAuditionExamBoardModel.Audition.ToString)
                     insc.Parameters.AddWithValue("@ExamBoard", syncAuditionExamBoardModel.ExamBoard.ToString)
                     If RecordInSync Then
-                        insc.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
+                        insc.Parameters.AddWithValue("@ModifiedDateTime", DBNull.Value)
                         insc.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
                     Else
                         insc.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
@@ -252,6 +252,10 @@ Public Class AuditionExamBoardProxy
             rm.Success = False
             rm.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodInfo.GetCurrentMethod.ToString)
             rm.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            checkc.Dispose()
+            updatec.Dispose()
+            insc.Dispose()
         End Try
 
         Return rm
@@ -414,7 +418,7 @@ Public Class AuditionExamBoardProxy
         Dim vrc = Me.ValidateLocalTable(UseMasterDatabase)
 
         If Not vrc.Success Then
-            Return vrc.ToServerReplyContext
+            Return New Models.ServerLKModelReplyContext(Of Models.LKAuditionExamBoardModel) With {.Success = False, .ErrorContext = vrc.ErrorContext}
         End If
 
         Dim TableName As String = "tblAuditionExamBoard"
