@@ -400,6 +400,10 @@ Public Class AuditionGenreProxy
 				ServerReplyContext.Success = False
 				ServerReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
 				ServerReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+			Finally
+				cmdTestExists.Dispose()
+				cmdUpdate.Dispose()
+				cmdInsert.Dispose()
 			End Try
 
 			Return ServerReplyContext
@@ -614,7 +618,7 @@ Public Class AuditionGenreProxy
 			End Using
 
 		Else
-			Return ServerObjectReplyContext.ToServerReplyContext
+			Return New ServerLKModelReplyContext(Of LKAuditionGenreModel) With {.Success = False, .ErrorContext = ServerObjectReplyContext.ErrorContext}
 		End If
 	End Function
 
