@@ -360,6 +360,10 @@ Public Class AuditionItemProxy
             ' Errors outside the per-command handlers report the connection string instead of the
             ' SQL.
             reply.ErrorContext.AdditionalInformation = $"Connection String : {LocalDatabase.LocalDatabaseConnection.ConnectionString}"
+        Finally
+            RecordExistsCmd.Dispose()
+            updatecmd.Dispose()
+            insertcmd.Dispose()
         End Try
 
         Return reply
@@ -535,9 +539,8 @@ Public Class AuditionItemProxy
                 End Try
             End Using
         Else
-            ' A failed validation returns the validation reply converted, not the lookup reply
-            ' type.
-            Return vt.ToServerReplyContext
+            ' A failed validation returns a lookup reply carrying the validation error.
+            Return New ServerLKModelReplyContext(Of LKAuditionItemModel) With {.Success = False, .ErrorContext = vt.ErrorContext}
         End If
 
     End Function
