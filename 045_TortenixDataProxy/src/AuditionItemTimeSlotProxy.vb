@@ -386,6 +386,10 @@ Public Class AuditionItemTimeSlotProxy
             ' Failures outside the per-command handlers report the connection string, since no
             ' single command applies.
             ReplyContext.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            CheckCmd.Dispose()
+            UpdCmd.Dispose()
+            InsCmd.Dispose()
         End Try
 
         Return ReplyContext
@@ -568,7 +572,7 @@ Public Class AuditionItemTimeSlotProxy
 
         Dim ValidateContext = ValidateLocalTable(UseMasterDatabase)
         If ValidateContext.Success = False Then
-            Return ValidateContext.ToServerReplyContext
+            Return New ServerLKModelReplyContext(Of LKAuditionItemTimeSlotModel) With {.Success = False, .ErrorContext = ValidateContext.ErrorContext}
         End If
 
         Dim LocalTableName = "tblAuditionItemTimeSlot"
