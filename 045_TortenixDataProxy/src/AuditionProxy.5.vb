@@ -234,6 +234,10 @@ Partial Public Class AuditionProxy
             ' Nothing here points to a single command, so the connection string is recorded
             ' instead.
             result.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            selectCmd.Dispose()
+            insertCmd.Dispose()
+            insertFirstTimeCmd.Dispose()
         End Try
 
 
