@@ -321,6 +321,10 @@ Public Class AuditionSubjectProxy
             objReply.Success = False
             objReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             objReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            sqlTest.Dispose()
+            sqlUpdate.Dispose()
+            sqlInsert.Dispose()
         End Try
         Return objReply
     End Function
@@ -460,7 +464,7 @@ Public Class AuditionSubjectProxy
 
     Public Async Function AuditionSubjectLookupItemAsync(ByVal ID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKAuditionSubjectModel))
         Dim r As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
-        If Not r.Success Then Return r.ToServerReplyContext
+        If Not r.Success Then Return New ServerLKModelReplyContext(Of LKAuditionSubjectModel) With {.Success = False, .ErrorContext = r.ErrorContext}
         Dim objName As String = "tblAuditionSubject"
         If UseMasterDatabase Then objName += "Master"
         Dim lookupItemReply As New ServerLKModelReplyContext(Of LKAuditionSubjectModel)
