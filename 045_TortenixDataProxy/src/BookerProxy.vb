@@ -347,6 +347,10 @@ inner join tblContact on tblContact.ContactID=Booker", UseMasterDatabase)
             oReply.Success = False
             oReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
             oReply.ErrorContext.AdditionalInformation = "Connection String : " & LocalDatabase.LocalDatabaseConnection.ConnectionString
+        Finally
+            oExistsCmd.Dispose()
+            oUpdateCmd.Dispose()
+            oInsertCmd.Dispose()
         End Try
         Return oReply
     End Function
@@ -421,6 +425,8 @@ inner join tblContact on tblContact.ContactID=Booker", UseMasterDatabase)
                 oReply.Success = False
                 oReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 oReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(oDeleteCmd)
+            Finally
+                oDeleteCmd.Dispose()
             End Try
 
         Else
@@ -434,6 +440,8 @@ inner join tblContact on tblContact.ContactID=Booker", UseMasterDatabase)
                 oReply.Success = False
                 oReply.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 oReply.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(oDeleteCmd)
+            Finally
+                oDeleteCmd.Dispose()
             End Try
         End If
         Return oReply
@@ -513,7 +521,9 @@ inner join tblContact on tblContact.ContactID=Booker", UseMasterDatabase)
                 Return oReply
             End Using
         Else
-            Return oValidateReply.ToServerReplyContext
+            oReply.Success = False
+            oReply.ErrorContext = oValidateReply.ErrorContext
+            Return oReply
         End If
     End Function
 
