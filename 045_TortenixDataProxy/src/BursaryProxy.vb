@@ -249,6 +249,10 @@ Public Class BursaryProxy
       ReplyContext.Success = False
       ReplyContext.ErrorContext = ProxyHelper.GetErrorContext(ex, MethodBase.GetCurrentMethod.ToString)
       ReplyContext.ErrorContext.AdditionalInformation = $"Connection String : {LocalDatabase.LocalDatabaseConnection.ConnectionString}"
+    Finally
+      UpdateSyncSQL.Dispose()
+      insertSyncSQL.Dispose()
+      InsertSQL.Dispose()
     End Try
 
     Return ReplyContext
@@ -411,7 +415,7 @@ Public Class BursaryProxy
 
     Dim rv_tlObjectExists = ValidateLocalTable(UseMasterDatabase)
     If Not rv_tlObjectExists.Success Then
-      Return rv_tlObjectExists.ToServerReplyContext
+      Return New ServerLKModelReplyContext(Of LKBursaryModel) With {.Success = False, .ErrorContext = rv_tlObjectExists.ErrorContext}
     End If
 
     Dim ObjName As String = "tblBursary"
