@@ -67,7 +67,7 @@ Public Class SeriesViewModel
         End Get
         Set(value As String)
             If Me.ChangePropertyValue(Of String)(m_TitlePath, value, "") Then
-                RaisePropertyChanged("TitlePath")
+                RaisePropertyChanged("Title")
             End If
         End Set
     End Property
