@@ -29,9 +29,8 @@ Public Class HTMLEditorViewModel
     Public Property BodyHTML As String
         Set(value As String)
             If ChangePropertyValue(m_BodyHTML, value) Then
-                ' The change is announced under the name HTML, not BodyHTML. Each real change also
-                ' marks the dialog modified and refreshes the toolbar.
-                RaisePropertyChanged("HTML")
+                ' Each real change also marks the dialog modified and refreshes the toolbar.
+                RaisePropertyChanged("BodyHTML")
                 Modified = True
                 ToolbarCoordinator.RefreshToolbarOnce()
             End If
