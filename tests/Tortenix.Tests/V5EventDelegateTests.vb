@@ -27,10 +27,11 @@ Public Class V5EventDelegateTests
         Await V5.OpenAsync(Console, "Events", "Event")
         Dim Card = CType(Console.CollectionDisplayContainerViewModel.RecordCardViewModel, EventViewModel)
         Card.MenuBarButtonCommand.Execute("AddRecord")
-        Await V5.WaitUntilAsync(Function() Card.ItemModel IsNot Nothing AndAlso Card.ItemModel.IsAdded AndAlso Card.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Events, "the new event")
+        ' Each step waits for the card's command to end too: Add clears Modified after the new event shows its service type, and Save goes on after it clears Modified.
+        Await V5.WaitUntilAsync(Function() Not Card.ExecutingCommand AndAlso Card.ItemModel IsNot Nothing AndAlso Card.ItemModel.IsAdded AndAlso Card.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Events, "the new event")
         Card.EventDsc = "Summer Concert"
         Card.MenuBarButtonCommand.Execute("SaveRecord")
-        Await V5.WaitUntilAsync(Function() Not Card.Modified, "the event saved")
+        Await V5.WaitUntilAsync(Function() Not Card.Modified AndAlso Not Card.ExecutingCommand, "the event saved")
 
         ' The delegate as the card sets it: the event, the pupil who books and pays, the event's VAT code.
         Dim Added = Card.EventDelegateViewModelCollection.Add(New Tortenix.Xperios.Models.EventDelegateModel With {
@@ -40,7 +41,7 @@ Public Class V5EventDelegateTests
         ' The card saves its delegates with a change of the event (an unchanged event saves nothing).
         Card.EventDsc = "Summer Concert, Evening"
         Card.MenuBarButtonCommand.Execute("SaveRecord")
-        Await V5.WaitUntilAsync(Function() Not Card.Modified, "the delegate saved")
+        Await V5.WaitUntilAsync(Function() Not Card.Modified AndAlso Not Card.ExecutingCommand, "the delegate saved")
         Assert.Empty(V5.Platform.Errors)
 
         Dim Read = Await New EventDelegateProxy(V5.Key).GetEventDelegateAsync(Added.EventDelegate)

@@ -181,10 +181,10 @@ Public Class V5JobsTests
 
         Card.MenuBarButtonCommand.Execute("AddRecord")
         ' The new event shows its service type once the card's lists are in (they load in the background).
-        Await WaitUntilAsync(Function() Card.ItemModel IsNot Nothing AndAlso Card.ItemModel.IsAdded AndAlso Card.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Events, "the new event")
+        Await WaitUntilAsync(Function() Not Card.ExecutingCommand AndAlso Card.ItemModel IsNot Nothing AndAlso Card.ItemModel.IsAdded AndAlso Card.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Events, "the new event")
         Card.EventDsc = "Summer Concert"
         Card.MenuBarButtonCommand.Execute("SaveRecord")
-        Await WaitUntilAsync(Function() Not Card.Modified, "the save")
+        Await WaitUntilAsync(Function() Not Card.Modified AndAlso Not Card.ExecutingCommand, "the save")
         Assert.Empty(Platform.Errors)
 
         Card.MenuBarButtonCommand.Execute("SendMail")
