@@ -73,9 +73,11 @@ Public Class ConnectionManagerProxy
 
                 If Response.IsSuccessStatusCode = True Then
                     Dim ResponseString As String = Await Response.Content.ReadAsStringAsync().ConfigureAwait(False)
-                    ' A successful reply here replaces the whole result, including any failure
-                    ' recorded by the APIService step.
-                    Results = JsonConvert.DeserializeObject(Of ServerReplyContext)(ResponseString)
+                    ' A successful reply here replaces the whole result, unless the APIService
+                    ' step recorded a failure, which is kept.
+                    If Results Is Nothing OrElse Results.Success Then
+                        Results = JsonConvert.DeserializeObject(Of ServerReplyContext)(ResponseString)
+                    End If
                 Else
                     Results.Success = False
                     Dim FailureResponseString As String = Await Response.Content.ReadAsStringAsync().ConfigureAwait(False)
