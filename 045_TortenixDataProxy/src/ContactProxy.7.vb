@@ -153,14 +153,14 @@ Partial Public Class ContactProxy
 		Using Command As New SqliteCommand(sql, LocalDatabase.LocalDatabaseConnection)
 			Try
 				Command.CommandType = Data.CommandType.Text
-				Command.Parameters.Add(New SqliteParameter("@Title", Title))
-				Command.Parameters.Add(New SqliteParameter("@Firstname", Firstname))
-				Command.Parameters.Add(New SqliteParameter("@LastName", LastName))
+				Command.Parameters.Add(New SqliteParameter("@Title", If(Title, "")))
+				Command.Parameters.Add(New SqliteParameter("@Firstname", If(Firstname, "")))
+				Command.Parameters.Add(New SqliteParameter("@LastName", If(LastName, "")))
 				Command.Parameters.Add(New SqliteParameter("@ContactCategory", ContactCategory))
-				Command.Parameters.Add(New SqliteParameter("@AddressLine1", AddressLine1))
-				Command.Parameters.Add(New SqliteParameter("@Email", Email))
-				Command.Parameters.Add(New SqliteParameter("@Landline1", Landline1))
-				Command.Parameters.Add(New SqliteParameter("@Mobile1", Mobile1))
+				Command.Parameters.Add(New SqliteParameter("@AddressLine1", If(AddressLine1, "")))
+				Command.Parameters.Add(New SqliteParameter("@Email", If(Email, "")))
+				Command.Parameters.Add(New SqliteParameter("@Landline1", If(Landline1, "")))
+				Command.Parameters.Add(New SqliteParameter("@Mobile1", If(Mobile1, "")))
 				Using DR = Await Command.ExecuteReaderAsync
 					Do While DR.Read
 						' A ContactID that is not a valid GUID throws here. IDs already added stay
