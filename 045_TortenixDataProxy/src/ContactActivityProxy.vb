@@ -764,7 +764,7 @@ Public Class ContactActivityProxy
             Dim LookupOrder As String = GetLookupListSortOrder()
             If LookupOrder = "" Then LookupOrder = "order by Subject"
             SQLstr = LookupSQL(UseMasterDatabase)
-            SQLstr = SQLstr & " where (Completed = '{0}'and ScheduledTime = '{1}'and ContactActivityType = '{2}'and RetryNo = '{3}') and " & SSQLG & ".RecordDeleted=0 " & LookupOrder
+            SQLstr = SQLstr & " where (Completed = '{0:yyyy-MM-dd HH:mm}'and ScheduledTime = '{1:yyyy-MM-dd HH:mm}'and ContactActivityType = '{2}'and RetryNo = '{3}') and " & SSQLG & ".RecordDeleted=0 " & LookupOrder
             Dim cmd As New Microsoft.Data.Sqlite.SqliteCommand(String.Format(SQLstr, Completed, ScheduledTime, ContactActivityType, RetryNo), LocalDatabase.LocalDatabaseConnection)
             Using cmd
                 cmd.CommandType = CommandType.Text
@@ -898,7 +898,7 @@ Public Class ContactActivityProxy
                     If ContactList.Count = 0 Then
                         With ca.AddContactActivityItem
                             .ToAddress = ToEmail
-                            .SubstitutionValues = SubstitutionValuesList(EmailIter)
+                            .SubstitutionValues = If(SubstitutionValuesList IsNot Nothing, SubstitutionValuesList(EmailIter), "")
                             Reply.ContactActivityItemsList.Add(.ContactActivityItem)
                         End With
                     Else
@@ -909,7 +909,7 @@ Public Class ContactActivityProxy
                             With ca.AddContactActivityItem
                                 .ToAddress = ToEmail
                                 .ContactID = ContactGuid.Value
-                                .SubstitutionValues = SubstitutionValuesList(EmailIter)
+                                .SubstitutionValues = If(SubstitutionValuesList IsNot Nothing, SubstitutionValuesList(EmailIter), "")
                                 Reply.ContactActivityItemsList.Add(.ContactActivityItem)
                             End With
                         Next
