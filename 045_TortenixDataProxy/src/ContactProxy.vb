@@ -292,9 +292,9 @@ Partial Public Class ContactProxy
     ''' </summary>
     Public Async Function FindOrganisationsAsync(ByVal ContactName As String, ByVal BusinessType As Guid, ByVal Longitude As Single, ByVal Latitude As Single, ByVal RadiusInKm As Single, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of Contact_FindOrganisationsModel))
         Dim respContext As ServerModelListReplyContext(Of Contact_FindOrganisationsModel)
-        ' ContactName is escaped for the query string. The other values are formatted with
-        ' String.Format's default conversions.
-        Dim fullURL As String = String.Format("ContactName={0}&BusinessType={1}&Longitude={2}&Latitude={3}&RadiusInKm={4}", Uri.EscapeDataString(If(ContactName, "")), BusinessType, Longitude, Latitude, RadiusInKm)
+        ' ContactName is escaped for the query string. The other values are formatted with the
+        ' invariant culture, so the coordinates always use a decimal point.
+        Dim fullURL As String = String.Format(System.Globalization.CultureInfo.InvariantCulture, "ContactName={0}&BusinessType={1}&Longitude={2}&Latitude={3}&RadiusInKm={4}", Uri.EscapeDataString(If(ContactName, "")), BusinessType, Longitude, Latitude, RadiusInKm)
         respContext = Await Me.GetListAsync(Of Contact_FindOrganisationsModel)("Contact/FindOrganisationsAsync", fullURL, UseMaster).ConfigureAwait(False)
         Return respContext
     End Function
