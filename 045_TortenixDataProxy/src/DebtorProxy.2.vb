@@ -101,9 +101,9 @@ Partial Public Class DebtorProxy
             LocalDatabase.ValidatedObjectList.Add(TmpTableName)
         End If
         If LocalDatabase.ValidatedObjectList.Contains("vw_DebtorsLedger") = False Then
-            ' This must match the 9 written into tblSyncTables below and the Version line in the
+            ' This must match the 10 written into tblSyncTables below and the Version line in the
             ' view header.
-            Dim CurrentVersionNo As Integer = 9
+            Dim CurrentVersionNo As Integer = 10
             Dim LocalVersionNo = LocalDatabase.GetLocalObjectVersionNo("vw_DebtorsLedger")
             If LocalVersionNo.Success = False Then
                 result = LocalVersionNo.asServerObjectReplyContext(Of Boolean)(False)
@@ -132,7 +132,7 @@ Partial Public Class DebtorProxy
                 sb.AppendLine("-- It is used by VSEditor to generate code.  Update the version number if the design of the view changes")
                 ' Keep this in step with CurrentVersionNo and the VersionNo written after the view
                 ' is created.
-                sb.AppendLine("-- Version=9")
+                sb.AppendLine("-- Version=10")
                 sb.AppendLine("CREATE View [vw_DebtorsLedger]")
                 sb.AppendLine("AS")
                 ' All three selects of the union must keep the same number and order of columns.
@@ -251,7 +251,7 @@ Partial Public Class DebtorProxy
                 sb.AppendLine("			'' as Status,")
                 sb.AppendLine("			Case ReceiptType")
                 sb.AppendLine("				when 0 then 'Cash'")
-                sb.AppendLine("				when 1 then 'Cheque-' + ChequeNo")
+                sb.AppendLine("				when 1 then 'Cheque-' || ChequeNo")
                 sb.AppendLine("				when 2 then 'Other'")
                 sb.AppendLine("				when 4 then 'Online'")
                 sb.AppendLine("				when 5 then 'External Source'")
@@ -360,14 +360,14 @@ Partial Public Class DebtorProxy
                     Return result
                 End If
                 If LocalVersionNo.ReplyObject = -1 Then
-                    SDR = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('vw_DebtorsLedger',9)")
+                    SDR = LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('vw_DebtorsLedger',10)")
                     If SDR.Success = False Then
                         result.Success = False
                         result.ErrorContext = SDR.ErrorContext
                         Return result
                     End If
                 Else
-                    SDR = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=9 where TableName = 'vw_DebtorsLedger'")
+                    SDR = LocalDatabase.ExecuteLocalSQL("Update tblSyncTables Set VersionNo=10 where TableName = 'vw_DebtorsLedger'")
                     If SDR.Success = False Then
                         result.Success = False
                         result.ErrorContext = SDR.ErrorContext
