@@ -16,8 +16,8 @@ Public Class ErrorLogProxy
 
     ''' <summary>
     ''' Makes sure the local error log table, or its Master copy, exists at schema version 4.
-    ''' Success is False only when the version lookup, the existence check, the drop or a create
-    ''' statement fails.
+    ''' Success is False only when the version lookup, the existence check, the drop, a create
+    ''' statement or the write of the version row fails.
     ''' </summary>
     Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As ServerObjectReplyContext(Of Boolean)
         Dim pReply = New ServerObjectReplyContext(Of Boolean) With {
