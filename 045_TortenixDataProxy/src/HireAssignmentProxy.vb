@@ -465,9 +465,9 @@ left join tblContact P on P.ContactID=PupilID", UseMasterDatabase)
         If UseMasterDatabase Then vTableName &= "Master"
         Dim vSQL As String = ""
         Dim vOrderBy As String = GetLookupListSortOrder()
-        If vOrderBy = "" Then vOrderBy = "order by HireID"
+        If vOrderBy = "" Then vOrderBy = "order by " & vTableName & ".HireID"
         vSQL = LookupSQL(UseMasterDatabase)
-        vSQL &= " where HireID = '{0}' and " & vTableName & ".RecordDeleted=0 " & vOrderBy
+        vSQL &= " where " & vTableName & ".HireID = '{0}' and " & vTableName & ".RecordDeleted=0 " & vOrderBy
         Using vCmd As New SqliteCommand(String.Format(vSQL, HireID), LocalDatabase.LocalDatabaseConnection)
             Try
                 vCmd.CommandType = CommandType.Text
@@ -498,7 +498,7 @@ left join tblContact P on P.ContactID=PupilID", UseMasterDatabase)
         If UseMasterDatabase Then vTableName &= "Master"
         Dim vSQL As String = ""
         Dim vOrderBy As String = GetLookupListSortOrder()
-        If vOrderBy = "" Then vOrderBy = "order by HireID"
+        If vOrderBy = "" Then vOrderBy = "order by " & vTableName & ".HireID"
         vSQL = LookupSQL(UseMasterDatabase)
         vSQL &= " where ResourceID = '{0}' and " & vTableName & ".RecordDeleted=0 " & vOrderBy
         Using vCmd As New SqliteCommand(String.Format(vSQL, ResourceID), LocalDatabase.LocalDatabaseConnection)
