@@ -16,7 +16,7 @@ Public Class IssueEventAttachmentProxy
 #Region " Local Table Routines "
     ''' <summary>
     ''' Returns True when the table was already valid, and False when it was just created. Success
-    ''' is false only if a check, the drop or a create statement failed.
+    ''' is false only if a check, the drop or the rebuild failed.
     ''' </summary>
     Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As ServerObjectReplyContext(Of Boolean)
         Dim rc As New ServerObjectReplyContext(Of Boolean)
