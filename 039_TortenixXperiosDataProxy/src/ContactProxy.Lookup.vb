@@ -105,14 +105,14 @@ Partial Public Class ContactProxy
 					aCommand.CommandType = CommandType.Text
 					' Names must match the @ placeholders in the query. Each placeholder appears
 					' several times but is bound once.
-					aCommand.Parameters.Add(New SqliteParameter("@Title", Title))
-					aCommand.Parameters.Add(New SqliteParameter("@Firstname", Firstname))
-					aCommand.Parameters.Add(New SqliteParameter("@LastName", LastName))
+					aCommand.Parameters.Add(New SqliteParameter("@Title", If(Title, "")))
+					aCommand.Parameters.Add(New SqliteParameter("@Firstname", If(Firstname, "")))
+					aCommand.Parameters.Add(New SqliteParameter("@LastName", If(LastName, "")))
 					aCommand.Parameters.Add(New SqliteParameter("@ContactCategory", ContactCategory))
-					aCommand.Parameters.Add(New SqliteParameter("@AddressLine1", AddressLine1))
-					aCommand.Parameters.Add(New SqliteParameter("@Email", Email))
-					aCommand.Parameters.Add(New SqliteParameter("@Landline1", Landline1))
-					aCommand.Parameters.Add(New SqliteParameter("@Mobile1", Mobile1))
+					aCommand.Parameters.Add(New SqliteParameter("@AddressLine1", If(AddressLine1, "")))
+					aCommand.Parameters.Add(New SqliteParameter("@Email", If(Email, "")))
+					aCommand.Parameters.Add(New SqliteParameter("@Landline1", If(Landline1, "")))
+					aCommand.Parameters.Add(New SqliteParameter("@Mobile1", If(Mobile1, "")))
 
 					Using aReader as SqliteDataReader = await aCommand.ExecuteReaderAsync
 						Do While aReader.Read
@@ -137,7 +137,7 @@ Partial Public Class ContactProxy
 	'--------------------------------------------------------------------------------------------------------------------
 	Public async function FindOrganisationsAsync(ContactName as string, Town as string, BusinessType as Guid, Longitude as single, Latitude as Single, RadiusInKm as single) as task(of Servermodellistreplycontext(of Contact_FindOrganisationsModel))
 		dim Params as string
-		Params = String.Format("ContactName={0}&Town={1}&BusinessType={2}&Longitude={3}&Latitude={4}&RadiusInKm={5}", Uri.EscapeDataString(If(ContactName, "")), Uri.EscapeDataString(If(Town, "")), BusinessType, Longitude, Latitude, RadiusInKm)
+		Params = String.Format(System.Globalization.CultureInfo.InvariantCulture, "ContactName={0}&Town={1}&BusinessType={2}&Longitude={3}&Latitude={4}&RadiusInKm={5}", Uri.EscapeDataString(If(ContactName, "")), Uri.EscapeDataString(If(Town, "")), BusinessType, Longitude, Latitude, RadiusInKm)
 		dim reply as servermodellistreplycontext(of Contact_FindOrganisationsModel) = await GetModelListAsync(of Contact_FindOrganisationsModel)("Contact/FindOrganisations", Params).ConfigureAwait(false)
 		Return reply
 	End function
