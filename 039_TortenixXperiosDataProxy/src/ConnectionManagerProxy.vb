@@ -82,8 +82,9 @@ Public Class ConnectionManagerProxy
 
 
         ' The same refresh is sent a second time, and this reply replaces the first one in
-        ' _return. This step is reached only if the first call threw no exception. A non-success
-        ' status from the first call does not stop it.
+        ' _return, unless the first call recorded a failure, which is kept. This step is reached
+        ' only if the first call threw no exception. A non-success status from the first call
+        ' does not stop it.
         Try
             ' A new HttpClient has no base address. A relative path would make SendAsync throw, so
             ' this call depends on APIConnector producing an absolute URI.
@@ -92,9 +93,11 @@ Public Class ConnectionManagerProxy
             Using hreqm As New HttpRequestMessage(HttpMethod.Get, _APICall)
                 Using _resultHM = Await _httpClient.SendAsync(hreqm).ConfigureAwait(False)
                     If _resultHM.IsSuccessStatusCode Then
-                        Using _returnStream = Await _resultHM.Content.ReadAsStreamAsync().ConfigureAwait(False)
-                            _return = Await JsonSerializer.DeserializeAsync(Of Core.ServerReplyContext)(_returnStream, JsonSerializerOptions).ConfigureAwait(False)
-                        End Using
+                        If _return Is Nothing OrElse _return.Success Then
+                            Using _returnStream = Await _resultHM.Content.ReadAsStreamAsync().ConfigureAwait(False)
+                                _return = Await JsonSerializer.DeserializeAsync(Of Core.ServerReplyContext)(_returnStream, JsonSerializerOptions).ConfigureAwait(False)
+                            End Using
+                        End If
                     Else
                         _return.Success = False
                         Dim errorMessage = Await _resultHM.Content.ReadAsStringAsync().ConfigureAwait(False)
