@@ -67,9 +67,11 @@ Public Class ConnectionManagerProxy
             Dim response = Await oHttpClient.SendAsync(request).ConfigureAwait(False)
             If response.IsSuccessStatusCode Then
                 Dim jsonString = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
-                ' The second call's reply replaces whatever the first call stored, so a
-                ' successful second call hides a failed status from the first.
-                srcRefresh = JsonConvert.DeserializeObject(Of ServerReplyContext)(jsonString)
+                ' The second call's reply replaces the first call's, unless the first call
+                ' recorded a failure, which is kept.
+                If srcRefresh Is Nothing OrElse srcRefresh.Success Then
+                    srcRefresh = JsonConvert.DeserializeObject(Of ServerReplyContext)(jsonString)
+                End If
             Else
                 srcRefresh.Success = False
                 Dim errorString = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
