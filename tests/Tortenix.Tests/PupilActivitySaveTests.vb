@@ -87,4 +87,23 @@ Public Class PupilActivitySaveTests
         End Using
     End Function
 
+    ' A sheet's empty cells leave a row's values Nothing: a parent with no title or phone numbers is
+    ' looked for among the cached contacts, and, found in none, queued as a new contact.
+    <Fact>
+    Public Async Function GroupImportCrossRefQueuesAParentGivenWithoutTitleOrPhones() As Task
+        Await PickDatabaseAsync()
+        CreateLocalTables()
+        Dim Import As New DataImportViewModel With {.VatCode = VATCodeID, .GroupServiceType = ServiceTypeID, .LedgerCode = Guid.NewGuid, .DefaultCentreID = Guid.NewGuid,
+            .MaleGender = Guid.NewGuid, .FemaleGender = Guid.NewGuid, .Transgender = Guid.NewGuid, .RatherNotSayGender = Guid.NewGuid,
+            .LinkModels = New Dictionary(Of String, List(Of IImportLinkedList)),
+            .AcademicYearViewModel = New AcademicYearViewModel With {.ItemModel = New AcademicYearModel With {.AcademicYear = Guid.NewGuid}}}
+        Dim Row As New GroupWB With {.PupilNo = 1001, .FirstName = "Tom", .LastName = "Lee", .Gender = "M", .GroupName = "Strings", .FromDate = New Date(2025, 9, 1),
+            .Relationship = "Mother", .ParentFirstName = "Ann", .ParentLastName = "Lee", .PrivateEmail = "ann@example.org"}
+        Dim Errors As New List(Of String)
+
+        Assert.True(Await Row.CrossRefAsync(Import, AddressOf Errors.Add), String.Join(" | ", Errors))
+        Assert.NotEqual(Guid.Empty, Row.ParentID)
+        Assert.Equal(Row.ParentID, CType(Assert.Single(Import.LinkModels("Parent")), ImportParent).ParentID)
+    End Function
+
 End Class

@@ -121,19 +121,4 @@ Public Class TuitionApplicationCardTests
         Assert.Empty(Platform.Errors)
     End Function
 
-    ''' <summary>
-    ''' The cache's tables, as the first sync of a whole database leaves them: each proxy of 039
-    ''' makes its own local table.
-    ''' </summary>
-    Private Shared Sub CreateLocalTables()
-        For Each ProxyType In GetType(ContactProxy).Assembly.GetTypes().Where(Function(t) t.IsClass AndAlso Not t.IsAbstract AndAlso t.GetConstructor(Type.EmptyTypes) IsNot Nothing)
-            Dim Validate = ProxyType.GetMethod("ValidateLocalTable", Type.EmptyTypes)
-            If Validate Is Nothing Then Continue For
-            Using Proxy = CType(Activator.CreateInstance(ProxyType), IDisposable)
-                Dim Made = CType(Validate.Invoke(Proxy, Nothing), ServerReplyContext)
-                Assert.True(Made.Success, ProxyType.Name & ": " & Made.ErrorContext?.Message)
-            End Using
-        Next
-    End Sub
-
 End Class

@@ -86,6 +86,21 @@ Public MustInherit Class XperiosStandInTests
     End Function
 
     ''' <summary>
+    ''' The cache's tables, as the first sync of a whole database leaves them (the stand-in holds
+    ''' only the tables these tests write): each proxy of 039 makes its own local table.
+    ''' </summary>
+    Protected Shared Sub CreateLocalTables()
+        For Each ProxyType In GetType(ContactProxy).Assembly.GetTypes().Where(Function(t) t.IsClass AndAlso Not t.IsAbstract AndAlso t.GetConstructor(Type.EmptyTypes) IsNot Nothing)
+            Dim Validate = ProxyType.GetMethod("ValidateLocalTable", Type.EmptyTypes)
+            If Validate Is Nothing Then Continue For
+            Using Proxy = CType(Activator.CreateInstance(ProxyType), IDisposable)
+                Dim Made = CType(Validate.Invoke(Proxy, Nothing), ServerReplyContext)
+                Assert.True(Made.Success, ProxyType.Name & ": " & Made.ErrorContext?.Message)
+            End Using
+        Next
+    End Sub
+
+    ''' <summary>
     ''' A report displayed as its screen's Display Report shows it (PreviewReportAsync), with no error shown
     ''' on Shown (the platform stand-in that takes the errors); each page's lines as the page shows them
     ''' (the labels of one line, left to right, joined by " | ").
