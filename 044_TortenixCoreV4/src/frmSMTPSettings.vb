@@ -6,10 +6,6 @@ Public Class frmSMTPSettings
 
     Dim m_DefaultEmailAddress As String = ""
 
-    <System.Runtime.InteropServices.DllImport("user32.dll")>
-    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
-    End Function
-
     ''' <summary>
     ''' This must be called before the form loads, because Load reads this value.
     ''' </summary>
@@ -22,13 +18,7 @@ Public Class frmSMTPSettings
 
     Private Sub frmCredentials_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Using Logo As Image = StyleManager.Logo32, ImageBitmap As New Bitmap(Logo)
-            Dim hIcon As IntPtr = ImageBitmap.GetHicon()
-            Using tempIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
-                Me.Icon = CType(tempIcon.Clone(), System.Drawing.Icon)
-            End Using
-            If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
-        End Using
+        Me.Icon = StyleManager.Icon
 
         txtReplyToEmail.Text = curSMTPSettings.SMTPUserEmail
         txtSMTPServer.Text = curSMTPSettings.SMTPServer
