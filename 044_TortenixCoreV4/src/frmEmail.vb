@@ -633,9 +633,7 @@ Public Class frmEmail
             Next
 
             If Cont Then
-                For Each Opened As Attachment In MailAttachments
-                    If TypeOf Opened.ContentStream Is FileStream Then Opened.Dispose()
-                Next
+                DisposeFileAttachments(MailAttachments)
                 MailAttachments = New List(Of Attachment)
             End If
 
@@ -647,9 +645,7 @@ Public Class frmEmail
         Dim Result As String = ""
 
         bret = SendMailItem(txtToEmail.Text, txtCCMail.Text, txtBCCMail.Text, m_DataRow, Result, ResolvedEmailMessage, m_ContactID, m_RecipientID, Nothing, MailAttachments.ToArray)
-        For Each Opened As Attachment In MailAttachments
-            If TypeOf Opened.ContentStream Is FileStream Then Opened.Dispose()
-        Next
+        DisposeFileAttachments(MailAttachments)
 
         If bret = False Then
             Prompt(Result, "Send Mail", MessageBoxButtons.OK)
@@ -731,9 +727,7 @@ Public Class frmEmail
                 End If
                 ' Any attachment that fails to load stops the whole batch before a single mail is
                 ' sent. There is no retry here, unlike single sends.
-                For Each Opened As Attachment In FileAttachments
-                    If Opened IsNot Nothing AndAlso TypeOf Opened.ContentStream Is FileStream Then Opened.Dispose()
-                Next
+                DisposeFileAttachments(FileAttachments)
                 Exit Sub
             End Try
         Next
@@ -794,9 +788,7 @@ Public Class frmEmail
             Application.DoEvents()
 
         Next
-        For Each Opened As Attachment In FileAttachments
-            If Opened IsNot Nothing AndAlso TypeOf Opened.ContentStream Is FileStream Then Opened.Dispose()
-        Next
+        DisposeFileAttachments(FileAttachments)
 
         If Success = ValidCount Then
             Prompt("The Email has been sent to all the Selected Recipients - Please note the Send Message", "Emails Sent", MessageBoxButtons.OK)
@@ -988,5 +980,15 @@ Public Class frmEmail
         EmailContactSearchForm.Close()
     End Sub
 
+
+    ''' <summary>
+    ''' Closes the attachments opened from files; Mail.SendMail detaches them, so they stay open
+    ''' until the sends that reuse them are done.
+    ''' </summary>
+    Private Shared Sub DisposeFileAttachments(Attachments As IEnumerable(Of Attachment))
+        For Each Opened As Attachment In Attachments
+            If Opened IsNot Nothing AndAlso TypeOf Opened.ContentStream Is FileStream Then Opened.Dispose()
+        Next
+    End Sub
 
 End Class
