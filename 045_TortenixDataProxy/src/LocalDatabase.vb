@@ -32,7 +32,7 @@ Public Class LocalDatabase
         Abort = False
         ' The 1 Jan 2000 floor matches the value seeded into tblSyncControl and the default in
         ' GetLastSyncDateTime.
-        LastSyncDateTime = "01-Jan-2000"
+        LastSyncDateTime = New DateTime(2000, 1, 1)
     End Sub
 
     Public Shared Function OpenLocalDatabase(CustomerNo As Integer, DeleteLocalDatabase As Boolean, LocaldatabasePath As String) As ServerReplyContext
@@ -175,6 +175,10 @@ Public Class LocalDatabase
         End If
         PhysicalDatabaseName = LocaldatabasePath & "/TortenixLocal_" & CustomerNo & ".sync"
         Dim fibb As FileInfo = New FileInfo(PhysicalDatabaseName)
+        If fibb.Exists = False Then
+            sr.SetError("Can't open Local Databases ", "Local database file not found", "")
+            Return sr
+        End If
         SQLitePCL.Batteries_V2.Init()
         ConnectionString = String.Format("Data Source = {0}", PhysicalDatabaseName)
         Dim MyLocalConnection As SqliteConnection = New SqliteConnection(ConnectionString)
@@ -192,6 +196,7 @@ Public Class LocalDatabase
                 MyLocalConnection.Close()
             Catch ex As Exception
                 sr.SetError("Can't open Local Databases ", ex.Message, ProxyHelper.DocumentSQLiteCommand(BusinessNameCmd))
+                MyLocalConnection.Close()
             End Try
         End Using
         Return sr
@@ -342,7 +347,7 @@ Public Class LocalDatabase
     ''' </summary>
     Public Shared Function GetLastSyncDateTime() As ServerObjectReplyContext(Of DateTime)
         Dim sr As ServerObjectReplyContext(Of DateTime) = New ServerObjectReplyContext(Of DateTime)
-        sr.ReplyObject = CDate("01-Jan-2000")
+        sr.ReplyObject = New DateTime(2000, 1, 1)
         Using cmd As SqliteCommand = New SqliteCommand("Select * from tblSyncControl", LocalDatabaseConnection)
             cmd.CommandType = CommandType.Text
             Try
@@ -592,14 +597,21 @@ Public Class LocalDatabase
                 Dim TaskReply As Task(Of Object)
 
 
-                ' For example, TotalRecords 5000 starts batches at offsets 2001 and 4001.
-                For i = 2001 To TotalRecords Step Take
+                ' For example, TotalRecords 5000 starts batches at offsets 2000 and 4000.
+                For i = Take To TotalRecords - 1 Step Take
                     TaskReply = ProcessSyncTakes(TableName, TableLastSyncDate, SharedTable, UseMasterDatabase, i, TotalRecords, SyncClass, GetMethod, UpdateMethod, CustomerID, UserID, DisplayMessageAction)
                     LaunchTasks.Add(TaskReply)
                 Next
-                ' This blocks until every other batch has finished, including its local update,
-                ' before the first batch is written.
-                Task.WaitAll(LaunchTasks.ToArray)
+                ' This waits until every other batch has finished, including its local update,
+                ' before the first batch is written. The first failed batch reply is kept.
+                Await Task.WhenAll(LaunchTasks)
+                For Each LaunchedTask In LaunchTasks
+                    Dim BatchReply As ServerReplyContext = CType(CType(LaunchedTask, Task(Of Object)).Result, ServerReplyContext)
+                    If BatchReply.Success = False Then
+                        sr = BatchReply
+                        Exit For
+                    End If
+                Next
             End If
 
         End If
@@ -611,8 +623,8 @@ Public Class LocalDatabase
                 SectionPC = CInt((Offset / TotalRecords) * 100)
             End If
             Dim finishPC As Integer = 0
-            ' Worked example with a total of 5000. Offset 0 shows "up to 40%", offset 2001 shows
-            ' "40% to 80%", and offset 4001 shows "80% to 100%", because 4001 + 2000 is more than
+            ' Worked example with a total of 5000. Offset 0 shows "up to 40%", offset 2000 shows
+            ' "40% to 80%", and offset 4000 shows "80% to 100%", because 4000 + 2000 is more than
             ' 5000.
             If Offset + Take > TotalRecords Then
                 finishPC = 100
