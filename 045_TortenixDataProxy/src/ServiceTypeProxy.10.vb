@@ -177,7 +177,7 @@ Partial Public Class ServiceTypeProxy
                 "from tblAuditionApplicant " & vbTab &
                 "inner join tblAudition on tblAudition.Audition=tblAuditionApplicant.Audition " & vbTab &
                 "Inner join tblContact on tblContact.ContactID=tblAuditionApplicant.PupilId " & vbTab &
-                "where tblAuditionApplicant.Status='M' union " & vbTab &
+                "where tblAuditionApplicant.Status='M' and tblAudition.ServiceType in (select ServiceType from tblServiceType where Manager = @UserID or AssistantManager = @UserID) union " & vbTab &
                 "Select" & vbTab & "2, " & vbTab & vbTab &
                 "tblEvent.ServiceType, " & vbTab & vbTab &
                 "tblEventDelegate.EventDelegate as ID, " & vbTab & vbTab &
@@ -189,7 +189,7 @@ Partial Public Class ServiceTypeProxy
                 "from tblEventDelegate " & vbTab &
                 "inner join tblEvent on tblEvent.EventID=tblEventDelegate.EventID " & vbTab &
                 "Inner join tblContact on tblContact.ContactID=tblEventDelegate.PupilId " & vbTab &
-                "where tblEventDelegate.Status='M' union " & vbTab &
+                "where tblEventDelegate.Status='M' and tblEvent.ServiceType in (select ServiceType from tblServiceType where Manager = @UserID or AssistantManager = @UserID) union " & vbTab &
                 "Select" & vbTab & "7, " & vbTab & vbTab &
                 "tblExamSession.ServiceType, " & vbTab & vbTab &
                 "tblExamSessionApplicant.ExamSessionApplicant as ID, " & vbTab & vbTab &
@@ -201,7 +201,7 @@ Partial Public Class ServiceTypeProxy
                 "from tblExamSessionApplicant " & vbTab &
                 "inner join tblExamSession on tblExamSession.ExamSession=tblExamSessionApplicant.ExamSession " & vbTab &
                 "Inner join tblContact on tblContact.ContactID=tblExamSessionApplicant.PupilId " & vbTab &
-                "where tblExamSessionApplicant.Status='M' union " & vbTab &
+                "where tblExamSessionApplicant.Status='M' and tblExamSession.ServiceType in (select ServiceType from tblServiceType where Manager = @UserID or AssistantManager = @UserID) union " & vbTab &
                 "Select" & vbTab & "9, " & vbTab & vbTab &
                 "tblStudy.ServiceType, " & vbTab & vbTab &
                 "tblStudyMember.StudyMember as ID, " & vbTab & vbTab &
@@ -213,9 +213,10 @@ Partial Public Class ServiceTypeProxy
                 "from tblStudyMember " & vbTab &
                 "inner join tblStudy on tblStudy.Study=tblStudyMember.Study " & vbTab &
                 "Inner join tblContact on tblContact.ContactID=tblStudyMember.PupilId " & vbTab &
-                "where tblStudyMember.Status='M' "
+                "where tblStudyMember.Status='M' and tblStudy.ServiceType in (select ServiceType from tblServiceType where Manager = @UserID or AssistantManager = @UserID) "
 
         Cmd = New SqliteCommand(CmdStr, LocalDatabase.LocalDatabaseConnection)
+        Cmd.Parameters.AddWithValue("@UserID", UserID.ToString())
 
         Try
 
@@ -237,7 +238,7 @@ Partial Public Class ServiceTypeProxy
                     If DR.Item("ChangeRequestDate") Is DBNull.Value Then
                         SR.ChangeRequestDate = Nothing
                     Else
-                        SR.ChangeRequestDate = DR.Item("ChangeRequestDate")
+                        SR.ChangeRequestDate = DR.GetDateTime(DR.GetOrdinal("ChangeRequestDate"))
                     End If
                     SR.ChangeRequestInfo = DR.Item("ChangeRequestInfo")
                     SR.FirstName = DR.Item("FirstName")
