@@ -26,14 +26,14 @@ Partial Public Class ServiceTypeProxy
 
                         ' SQLite hands integers back as 64-bit values, so CInt narrows them.
                         m.ServiceTypeCategory = CInt(rdr.Item("ServiceTypeCategory"))
-                        m.ServiceType = CType(rdr.Item("ServiceType"), Guid)
-                        m.ID = CType(rdr.Item("ID"), Guid)
+                        m.ServiceType = rdr.GetGuid(rdr.GetOrdinal("ServiceType"))
+                        m.ID = rdr.GetGuid(rdr.GetOrdinal("ID"))
                         m.ActivityDsc = CStr(rdr.Item("ActivityDsc"))
                         ' A null date cannot be cast to Date?, so it is mapped to Nothing first.
                         If rdr.Item("LeaveRequestDate") Is DBNull.Value Then
                             m.LeaveRequestDate = Nothing
                         Else
-                            m.LeaveRequestDate = CType(rdr.Item("LeaveRequestDate"), Date?)
+                            m.LeaveRequestDate = rdr.GetDateTime(rdr.GetOrdinal("LeaveRequestDate"))
                         End If
                         ' A null in these columns makes CStr throw, and the catch then returns a
                         ' failed reply holding the rows read so far.
