@@ -136,7 +136,13 @@ Partial Public Class ServiceTypeProxy
       sSQL.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
       sSQL.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
       sSQL.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-      Tortenix.DataProxy.LocalDatabase.ExecuteLocalSQL(sSQL.ToString())
+      Dim CreateRC As Tortenix.Xperios.Core.ServerReplyContext
+      CreateRC = Tortenix.DataProxy.LocalDatabase.ExecuteLocalSQL(sSQL.ToString())
+      If CreateRC.Success = False Then
+        ReplyContext.Success = False
+        ReplyContext.ErrorContext = CreateRC.ErrorContext
+        Return ReplyContext
+      End If
 
       sSQL = New System.Text.StringBuilder
       sSQL.AppendLine("CREATE INDEX " & TableName & "_ServiceTypeCategory On " & TableName & " (ServiceTypeCategory)")
