@@ -980,7 +980,7 @@ left join tblContact CA on CA.ZendevioContactID=[tblIssue].AllocatedToZendevioID
             sSQL = LookupSQL(UseMasterDatabase)
             ' {0} is filled by String.Format on the next line, not by a SQL parameter. Any literal
             ' brace added to this SQL would break that call.
-            sSQL = sSQL & " where IssueSeverity = '{0}' and " & LocalTableName & ".RecordDeleted=0 " & sOrderBy
+            sSQL = sSQL & " where " & LocalTableName & ".IssueSeverity = '{0}' and " & LocalTableName & ".RecordDeleted=0 " & sOrderBy
 
             Using cmdsel As New SqliteCommand(String.Format(sSQL, IssueSeverity), LocalDatabase.LocalDatabaseConnection)
 
@@ -1027,7 +1027,7 @@ left join tblContact CA on CA.ZendevioContactID=[tblIssue].AllocatedToZendevioID
             Dim sOrderBy As String = GetLookupListSortOrder()
             If sOrderBy = "" Then sOrderBy = "order by IssueSummary"
             sSQL = LookupSQL(UseMasterDatabase)
-            sSQL = sSQL & " where IssueArea = '{0}' and " & LocalTableName & ".RecordDeleted=0 " & sOrderBy
+            sSQL = sSQL & " where " & LocalTableName & ".IssueArea = '{0}' and " & LocalTableName & ".RecordDeleted=0 " & sOrderBy
 
             Using cmdsel As New SqliteCommand(String.Format(sSQL, IssueArea), LocalDatabase.LocalDatabaseConnection)
 
@@ -1074,7 +1074,7 @@ left join tblContact CA on CA.ZendevioContactID=[tblIssue].AllocatedToZendevioID
             Dim sOrderBy As String = GetLookupListSortOrder()
             If sOrderBy = "" Then sOrderBy = "order by IssueSummary"
             sSQL = LookupSQL(UseMasterDatabase)
-            sSQL = sSQL & " where IssueClassification = '{0}' and " & LocalTableName & ".RecordDeleted=0 " & sOrderBy
+            sSQL = sSQL & " where " & LocalTableName & ".IssueClassification = '{0}' and " & LocalTableName & ".RecordDeleted=0 " & sOrderBy
 
             Using cmdsel As New SqliteCommand(String.Format(sSQL, IssueClassification), LocalDatabase.LocalDatabaseConnection)
 
@@ -1121,7 +1121,7 @@ left join tblContact CA on CA.ZendevioContactID=[tblIssue].AllocatedToZendevioID
             Dim sOrderBy As String = GetLookupListSortOrder()
             If sOrderBy = "" Then sOrderBy = "order by IssueSummary"
             sSQL = LookupSQL(UseMasterDatabase)
-            sSQL = sSQL & " where IssueTeam = '{0}' and " & LocalTableName & ".RecordDeleted=0 " & sOrderBy
+            sSQL = sSQL & " where " & LocalTableName & ".IssueTeam = '{0}' and " & LocalTableName & ".RecordDeleted=0 " & sOrderBy
 
             Using cmdsel As New SqliteCommand(String.Format(sSQL, IssueTeam), LocalDatabase.LocalDatabaseConnection)
 
