@@ -235,6 +235,7 @@ Public Class ProspectusItemLanguageProxy
                         While DT.Read
                             RecordExists = True
                         End While
+                        DT.Close()
                     Catch ex As Exception
                         RetVal.Success = False
                         RetVal.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
