@@ -239,7 +239,7 @@ Public Class LocalDatabase
 
     Public Shared Function GetLastSyncDateTime() As ServerObjectReplyContext(Of DateTime)
         ' This is returned when tblSyncControl has no row.
-        Dim ReturnStatus As New ServerObjectReplyContext(Of DateTime) With {.ReplyObject = "01-Jan-2000"}
+        Dim ReturnStatus As New ServerObjectReplyContext(Of DateTime) With {.ReplyObject = New DateTime(2000, 1, 1)}
         Using cnn As New DatabaseConnection
             Using sqlcmd As New SqliteCommand("Select * from tblSyncControl", cnn.Connection)
                 sqlcmd.CommandType = Data.CommandType.Text
@@ -249,7 +249,7 @@ Public Class LocalDatabase
                             ReturnStatus.ReplyObject = dr("LastSyncDateTime")
                             ' Comparing a DateTime with Nothing tests for DateTime.MinValue, which
                             ' is replaced with the same floor date as the default.
-                            If ReturnStatus.ReplyObject = Nothing Then ReturnStatus.ReplyObject = "01-Jan-2000"
+                            If ReturnStatus.ReplyObject = Nothing Then ReturnStatus.ReplyObject = New DateTime(2000, 1, 1)
                         End While
                     End Using
                 Catch ex As Exception
