@@ -241,7 +241,7 @@ Public Class LocalDatabase
 
     Public Shared Function GetLastSyncDateTime() As ServerObjectReplyContext(Of DateTime)
         ' This is returned when tblSyncControl has no row or stores Date.MinValue.
-        Dim Reply As New ServerObjectReplyContext(Of DateTime) With {.ReplyObject = "01-Jan-2000"}
+        Dim Reply As New ServerObjectReplyContext(Of DateTime) With {.ReplyObject = New DateTime(2000, 1, 1)}
         Using Connection As DatabaseConnection = New DatabaseConnection
             Using cmd As SqliteCommand = New SqliteCommand("Select * from tblSyncControl", Connection.Connection)
                 cmd.CommandType = CommandType.Text
@@ -249,7 +249,7 @@ Public Class LocalDatabase
                     Using RS As SqliteDataReader = cmd.ExecuteReader
                         Do While RS.Read
                             Reply.ReplyObject = RS.Item("LastSyncDateTime")
-                            If Reply.ReplyObject = Date.MinValue Then Reply.ReplyObject = "01-Jan-2000"
+                            If Reply.ReplyObject = Date.MinValue Then Reply.ReplyObject = New DateTime(2000, 1, 1)
                         Loop
                     End Using
 
