@@ -232,7 +232,7 @@ Public Class RegisterKeyProxy
             UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
           Else
             UpdateCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-            UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{sk.LastSyncDateTime}")
+            UpdateCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{sk.LastSyncDateTime:yyyy-MM-dd HH:mm}")
           End If
           Try
             Await UpdateCmd.ExecuteNonQueryAsync()
@@ -257,7 +257,7 @@ Public Class RegisterKeyProxy
             InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
           Else
             InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-            InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{sk.LastSyncDateTime}")
+            InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{sk.LastSyncDateTime:yyyy-MM-dd HH:mm}")
           End If
           Try
             Await InsertCmd.ExecuteNonQueryAsync()
