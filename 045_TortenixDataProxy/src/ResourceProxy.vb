@@ -681,7 +681,7 @@ left join tblResourceType on tblResourceType.ResourceType=tblResource.ResourceTy
     LookupSortOrder = GetLookupListSortOrder()
     If LookupSortOrder = "" Then LookupSortOrder = "order by ResourceDsc"
     SQL = LookupSQL(UseMasterDatabase)
-    SQL += " where ResourceType = '{0}' and " & Tablename & ".RecordDeleted=0 " & LookupSortOrder
+    SQL += " where " & Tablename & ".ResourceType = '{0}' and " & Tablename & ".RecordDeleted=0 " & LookupSortOrder
     ' The sort order is part of SQL before String.Format runs, so a brace in it throws just as one
     ' in LookupSQL would.
     Using lookupsqc As New SqliteCommand(String.Format(SQL, ResourceType), LocalDatabase.LocalDatabaseConnection)
@@ -753,7 +753,7 @@ left join tblResourceType on tblResourceType.ResourceType=tblResource.ResourceTy
     SQL = LookupSQL(UseMasterDatabase)
     ' {0} uses Guid's default lowercase hyphenated form, the same form ResourceGroup.ToString
     ' writes on insert and update, so the text comparison matches.
-    SQL += " where ResourceGroup = '{0}' and " & Tablename & ".RecordDeleted=0 " & LookupSortOrder
+    SQL += " where " & Tablename & ".ResourceGroup = '{0}' and " & Tablename & ".RecordDeleted=0 " & LookupSortOrder
     Using lookupsqc As New SqliteCommand(String.Format(SQL, ResourceGroup), LocalDatabase.LocalDatabaseConnection)
       Try
         lookupsqc.CommandType = CommandType.Text
