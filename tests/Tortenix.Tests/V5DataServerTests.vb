@@ -109,13 +109,14 @@ Public Class V5DataServerTests
     ''' The directory's user and two customers stored; then V5 starts as winSplash starts it: the
     ''' database manager signs in and lists the databases, the chosen one opens, the console starts
     ''' and, the database being new, its menu waits for the first sync, run here as the console's
-    ''' thread runs it.
+    ''' thread runs it. Stored runs on the server's data before the start.
     ''' </summary>
-    Private Async Function FirstStartAsync() As Task(Of DatabaseManagerViewModel)
+    Private Async Function FirstStartAsync(Optional Stored As Action = Nothing) As Task(Of DatabaseManagerViewModel)
         Dim Directory = Await New ZendevioADProxy().CreateUserAsync(New ZendevioContactModel With {.ZendevioID = ZendevioID, .GivenName = "Jo", .Surname = "Hart"})
         Assert.True(Directory.Success, Directory.ErrorContext?.Message)
         Await StoreCustomerAsync(300201, "Riverside Music Service", "Contact")
         Await StoreCustomerAsync(300202, "Hillside Music Hub", "Contact", "Department")
+        Stored?.Invoke()
 
         Dim Manager As New DatabaseManagerViewModel
         EnsembleViewModel.DatabaseManagerViewModel = Manager
@@ -200,6 +201,37 @@ Public Class V5DataServerTests
         Dim Read = Await New DepartmentProxy(EnsembleViewModel.CurrentCustomer.APIKey0.ToString.ToUpper).GetDepartmentAsync(Row.ID)
         Assert.True(Read.Success, Read.ErrorContext?.Message)
         Assert.Equal("Strings and Brass", Read.Model.DepartmentDsc)
+        Assert.Empty(Platform.Errors)
+    End Function
+
+    ''' <summary>
+    ''' A table larger than one batch (2000 rows) is read from offsets 0 and 2000, and every row
+    ''' reaches the local database.
+    ''' </summary>
+    <Fact>
+    Public Async Function FirstSyncKeepsEveryRowOfATableLargerThanOneBatch() As Task
+        Dim Manager = Await FirstStartAsync(
+            Sub()
+                ' 2000 copies of the customer's one department on the server, under keys of their own.
+                Using Db As New Microsoft.Data.Sqlite.SqliteConnection("Data Source=" & Path.Combine(Folder, "server", "Customer300202.db"))
+                    Db.Open()
+                    Dim Columns As New List(Of String)
+                    Using Cmd As New Microsoft.Data.Sqlite.SqliteCommand("PRAGMA table_info(tblDepartment)", Db), Reader = Cmd.ExecuteReader()
+                        While Reader.Read()
+                            Columns.Add("[" & Reader.GetString(1) & "]")
+                        End While
+                    End Using
+                    Dim Values = Columns.Select(Function(c) If(c = "[Department]", "printf('%08x-0000-4000-8000-000000000000', n.i)", c))
+                    Using Cmd As New Microsoft.Data.Sqlite.SqliteCommand($"with recursive n(i) as (select 1 union all select i + 1 from n where i < 2000) insert into tblDepartment ({String.Join(", ", Columns)}) select {String.Join(", ", Values)} from tblDepartment, n", Db)
+                        Assert.Equal(2000, Cmd.ExecuteNonQuery())
+                    End Using
+                End Using
+            End Sub)
+        Manager.AbortWorkerProcesses = True
+        Await Syncing
+        Using Cmd As New Microsoft.Data.Sqlite.SqliteCommand("select count(*) from tblDepartment", LocalDatabase.LocalDatabaseConnection)
+            Assert.Equal(2001L, CLng(Cmd.ExecuteScalar()))
+        End Using
         Assert.Empty(Platform.Errors)
     End Function
 
