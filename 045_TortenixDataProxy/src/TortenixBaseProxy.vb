@@ -156,13 +156,13 @@ Public Class TortenixBaseProxy
                 Else
                     ' Without UseLastSyncDate, a fixed early date replaces LastSyncDateTime;
                     ' Offset and Take still page the result.
-                    URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}&CustomerID={3}", CDate("01-Jan-2000"), Offset, Take, CustomerID)
+                    URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}&CustomerID={3}", New DateTime(2000, 1, 1), Offset, Take, CustomerID)
                 End If
             Else
                 If UseLastSyncDate Then
                     URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}", LastSyncDateTime, Offset, Take)
                 Else
-                    URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}", CDate("01-Jan-2000"), Offset, Take)
+                    URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}", New DateTime(2000, 1, 1), Offset, Take)
                 End If
             End If
             Dim URL As String = APIService($"{ObjectName}/Get{ObjectName}ToSyncAsync?{URLAttributes}")
@@ -242,13 +242,13 @@ Public Class TortenixBaseProxy
                 If UseLastSyncDate Then
                     URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}&ContactID={3}&CustomerID={4}", LastSyncDateTime, Offset, Take, ContactID.ToString, CustomerID)
                 Else
-                    URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}&ContactID={3}&CustomerID={4}", CDate("01-Jan-2000"), Offset, Take, ContactID.ToString, CustomerID)
+                    URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}&ContactID={3}&CustomerID={4}", New DateTime(2000, 1, 1), Offset, Take, ContactID.ToString, CustomerID)
                 End If
             Else
                 If UseLastSyncDate Then
                     URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}&ContactID={3}", LastSyncDateTime, Offset, Take, ContactID.ToString)
                 Else
-                    URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}&ContactID={3}", CDate("01-Jan-2000"), Offset, Take, ContactID.ToString)
+                    URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}&ContactID={3}", New DateTime(2000, 1, 1), Offset, Take, ContactID.ToString)
                 End If
             End If
             Dim URL As String = APIService($"{ObjectName}/Get{ObjectName}APPToSyncAsync?{URLAttributes}")
