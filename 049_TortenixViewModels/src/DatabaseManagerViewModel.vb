@@ -65,7 +65,7 @@ Partial Public Class DatabaseManagerViewModel
     ''' The string is converted to a DateTime when the instance is created, so LastSyncDateTime
     ''' is never left at DateTime.MinValue.
     ''' </summary>
-    Private m_LastSyncDateTime As DateTime = "01-Jan-2000"
+    Private m_LastSyncDateTime As DateTime = New DateTime(2000, 1, 1)
 
     ''' <summary>
     ''' This reads BaseProxy.LiveConnection on every get. No change notification is raised, so
