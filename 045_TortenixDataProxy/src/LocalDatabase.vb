@@ -593,7 +593,7 @@ Public Class LocalDatabase
             TotalRecords = SyncObjectList.TotalLKRecords
             If TotalRecords > Take Then
 
-                Dim LaunchTasks As New List(Of Task)
+                Dim LaunchTasks As New List(Of Task(Of Object))
                 Dim TaskReply As Task(Of Object)
 
 
@@ -604,9 +604,7 @@ Public Class LocalDatabase
                 Next
                 ' This waits until every other batch has finished, including its local update,
                 ' before the first batch is written. The first failed batch reply is kept.
-                Await Task.WhenAll(LaunchTasks)
-                For Each LaunchedTask In LaunchTasks
-                    Dim BatchReply As ServerReplyContext = CType(CType(LaunchedTask, Task(Of Object)).Result, ServerReplyContext)
+                For Each BatchReply As ServerReplyContext In Await Task.WhenAll(LaunchTasks)
                     If BatchReply.Success = False Then
                         sr = BatchReply
                         Exit For
