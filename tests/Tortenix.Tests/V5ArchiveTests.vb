@@ -30,7 +30,7 @@ Public Class V5ArchiveTests
 
         Await V5.WaitUntilAsync(Function() V5.Platform.Questions.Count > 0, "the question")
         Assert.StartsWith("Archive Record: ", Assert.Single(V5.Platform.Questions))
-        Await V5.WaitUntilAsync(Function() Card.ItemModel.Archive AndAlso Card.ItemModel.IsUnchanged, "the archive saved")
+        Await V5.WaitUntilAsync(Function() Card.ItemModel.Archive AndAlso Card.ItemModel.IsUnchanged AndAlso Not Card.ExecutingCommand, "the archive saved")
         Dim Read = Await New DepartmentProxy(V5.Key).GetDepartmentAsync(Row.ID)
         Assert.True(Read.Model.Archive)
         Assert.Empty(V5.Platform.Errors)

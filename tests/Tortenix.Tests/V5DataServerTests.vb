@@ -32,7 +32,6 @@ Public Class V5DataServerTests
     Private ReadOnly WasLive As Boolean = Tortenix.Core.BaseProxy.LiveConnection
     Private ReadOnly WasConsole As ConsoleViewModel = EnsembleViewModel.ConsoleViewModel
     Private ReadOnly WasDatabaseManager As DatabaseManagerViewModel = EnsembleViewModel.DatabaseManagerViewModel
-    Private Syncing As Task
 
     Public Sub New()
         Server = New StandInServer(Path.Combine(Folder, "server"))
@@ -109,7 +108,7 @@ Public Class V5DataServerTests
     ''' The directory's user and two customers stored; then V5 starts as winSplash starts it: the
     ''' database manager signs in and lists the databases, the chosen one opens, the console starts
     ''' and, the database being new, its menu waits for the first sync, run here as the console's
-    ''' thread runs it. Stored runs on the server's data before the start.
+    ''' thread runs it, whose loop then stops. Stored runs on the server's data before the start.
     ''' </summary>
     Private Async Function FirstStartAsync(Optional Stored As Action = Nothing) As Task(Of DatabaseManagerViewModel)
         Dim Directory = Await New ZendevioADProxy().CreateUserAsync(New ZendevioContactModel With {.ZendevioID = ZendevioID, .GivenName = "Jo", .Surname = "Hart"})
@@ -134,9 +133,13 @@ Public Class V5DataServerTests
 
         Dim Built As New TaskCompletionSource(Of Boolean)
         AddHandler Console.PropertyChanged, Sub(Sender, e) If e.PropertyName = "HamburgerMenuItems" Then Built.TrySetResult(True)
-        Syncing = Manager.ManageDatabaseSyncAsync()
+        Dim Syncing = Manager.ManageDatabaseSyncAsync()
         Dim Finished = Await Task.WhenAny(Built.Task, Syncing, Task.Delay(TimeSpan.FromSeconds(90)))
         Assert.True(Finished Is Built.Task, "The menu was not built: " & Console.CurrentProcess & " | " & String.Join("; ", Platform.Errors.Concat(Console.ListNotifications.Select(Function(n) n.NotificationDsc))))
+        ' The sync's first pass ends and its loop stops before the user works, as the local
+        ' database's one connection is not shared across threads.
+        Manager.AbortWorkerProcesses = True
+        Await Syncing
         Return Manager
     End Function
 
@@ -173,10 +176,6 @@ Public Class V5DataServerTests
     <Fact>
     Public Async Function DepartmentOpenedFromTheConsolesMenuIsSavedWithTheToolbar() As Task
         Dim Manager = Await FirstStartAsync()
-        ' The sync's first pass ends and its loop stops before the user works, as the local
-        ' database's one connection is not shared across threads.
-        Manager.AbortWorkerProcesses = True
-        Await Syncing
         Dim Console = EnsembleViewModel.ConsoleViewModel
         Dim MenuButton = Console.MenuBarButtonCommand
 
@@ -196,7 +195,7 @@ Public Class V5DataServerTests
         Dim Card = CType(Container.RecordCardViewModel, DepartmentViewModel)
         Card.DepartmentDsc = "Strings and Brass"
         Card.MenuBarButtonCommand.Execute("SaveRecord")
-        Await WaitUntilAsync(Function() Not Card.Modified, "the save")
+        Await WaitUntilAsync(Function() Not Card.Modified AndAlso Not Card.ExecutingCommand, "the save")
 
         Dim Read = Await New DepartmentProxy(EnsembleViewModel.CurrentCustomer.APIKey0.ToString.ToUpper).GetDepartmentAsync(Row.ID)
         Assert.True(Read.Success, Read.ErrorContext?.Message)
@@ -227,8 +226,6 @@ Public Class V5DataServerTests
                     End Using
                 End Using
             End Sub)
-        Manager.AbortWorkerProcesses = True
-        Await Syncing
         Using Cmd As New Microsoft.Data.Sqlite.SqliteCommand("select count(*) from tblDepartment", LocalDatabase.LocalDatabaseConnection)
             Assert.Equal(2001L, CLng(Cmd.ExecuteScalar()))
         End Using

@@ -167,7 +167,7 @@ Public Class V5JobsTests
 
         Await WaitUntilAsync(Function() Platform.Questions.Count > 0, "the question")
         Assert.StartsWith("Delete Record: ", Assert.Single(Platform.Questions))
-        Await WaitUntilAsync(Function() Not Card.Modified, "the delete")
+        Await WaitUntilAsync(Function() Not Card.Modified AndAlso Not Card.ExecutingCommand, "the delete")
         Dim Read = Await New DepartmentProxy(Key).GetDepartmentAsync(Row.ID)
         Assert.Null(Read.Model)
         Assert.Empty(Platform.Errors)
