@@ -175,7 +175,7 @@ Public Class V5DataServerTests
 
     <Fact>
     Public Async Function DepartmentOpenedFromTheConsolesMenuIsSavedWithTheToolbar() As Task
-        Dim Manager = Await FirstStartAsync()
+        Await FirstStartAsync()
         Dim Console = EnsembleViewModel.ConsoleViewModel
         Dim MenuButton = Console.MenuBarButtonCommand
 
@@ -209,7 +209,7 @@ Public Class V5DataServerTests
     ''' </summary>
     <Fact>
     Public Async Function FirstSyncKeepsEveryRowOfATableLargerThanOneBatch() As Task
-        Dim Manager = Await FirstStartAsync(
+        Await FirstStartAsync(
             Sub()
                 ' 2000 copies of the customer's one department on the server, under keys of their own.
                 Using Db As New Microsoft.Data.Sqlite.SqliteConnection("Data Source=" & Path.Combine(Folder, "server", "Customer300202.db"))
