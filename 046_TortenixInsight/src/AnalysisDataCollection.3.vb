@@ -92,7 +92,7 @@ Partial Public Class AnalysisDataCollection
                             s += fc.Column.Key + " like '" + fc.CompareValue.ToString.Replace("'", "''").Replace("*", "%") + "'"
 
                         Case FilterComparisionOperator.NotLike
-                            s += fc.Column.Key + "not like '" + fc.CompareValue.ToString.Replace("'", "''").Replace("*", "%") + "'"
+                            s += fc.Column.Key + " not like '" + fc.CompareValue.ToString.Replace("'", "''").Replace("*", "%") + "'"
 
                         Case FilterComparisionOperator.GreaterThan
                             ' Every comparison quotes the value as text, so the expression's
@@ -257,7 +257,8 @@ Partial Public Class AnalysisDataCollection
 
         Try
 
-            SchemaColumnIndex.TryGetValue(e.GridColumn.Key, dr)
+            Dim sKey As String = e.CurrentOutlineLevel.ToString & "|" & e.GridColumn.Key
+            SchemaColumnIndex.TryGetValue(sKey, dr)
             If dr Is Nothing Then
                 ' On a cache miss, the schema table for the row's outline level is scanned. Only
                 ' found rows are cached, so a column with no schema row is scanned again for every
@@ -281,21 +282,21 @@ Partial Public Class AnalysisDataCollection
                         Exit For
                     End If
                 Next
-                If dr IsNot Nothing Then SchemaColumnIndex.Add(e.GridColumn.Key, dr)
+                If dr IsNot Nothing Then SchemaColumnIndex.Add(sKey, dr)
             End If
 
             If Not dr Is Nothing Then
                 If dr("isRTF") = True Then
-                    If e.Value = "" Then
+                    If e.Value Is DBNull.Value OrElse e.Value = "" Then
                         e.Workbook.WindowOptions.SelectedWorksheet.Rows(e.CurrentRowIndex).Cells(e.CurrentColumnIndex).Value = ""
                     Else
                         ' Character code 123 is "{", which RTF text starts with. Other values in
                         ' an RTF column are written unchanged.
                         If Asc(e.Value) = 123 Then
-                            Dim r As New RichTextBox
-                            r.Rtf = e.Value
-                            e.Workbook.WindowOptions.SelectedWorksheet.Rows(e.CurrentRowIndex).Cells(e.CurrentColumnIndex).Value = r.Text
-                            r.Dispose()
+                            Using r As New RichTextBox
+                                r.Rtf = e.Value
+                                e.Workbook.WindowOptions.SelectedWorksheet.Rows(e.CurrentRowIndex).Cells(e.CurrentColumnIndex).Value = r.Text
+                            End Using
                         Else
                             e.Workbook.WindowOptions.SelectedWorksheet.Rows(e.CurrentRowIndex).Cells(e.CurrentColumnIndex).Value = e.Value
                         End If
