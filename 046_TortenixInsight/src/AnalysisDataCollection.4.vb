@@ -61,6 +61,7 @@ Partial Public Class AnalysisDataCollection
                                     errorDetail = "Successfull (" & dsData.Tables(0).Rows.Count & " row(s) affected)"
                                 Catch ex As Exception
                                     errorDetail = ex.Message
+                                    dsData = Nothing
                                 End Try
                             End Using
                         Else
@@ -122,8 +123,8 @@ Partial Public Class AnalysisDataCollection
                         End If
 
 
-                        ' Only the SMO path can leave dsData as Nothing. The SqlClient path always
-                        ' keeps the DataSet created above, even after a failed fill.
+                        ' dsData is Nothing when the read failed: the SMO path returns Nothing, and a
+                        ' failed SqlClient fill clears the DataSet created above.
                         If dsData Is Nothing Then
                             'Couldn't read the data
                             e.Result = New Object() {False, errorDetail}
@@ -158,7 +159,7 @@ Partial Public Class AnalysisDataCollection
             Case Connection.ConnectionTypeEnum.MSAccess
 
                 'Always us SQL get data for an Access datasource
-                EnableSQL = True
+                If Me.InvokeRequired Then Me.Invoke(New System.Windows.Forms.MethodInvoker(Sub() EnableSQL = True)) Else EnableSQL = True
 
                 'Does the work of reading data
                 'Any inforamtion we want to send back to the worker thread must be stored as a property of "e"
@@ -200,12 +201,14 @@ Partial Public Class AnalysisDataCollection
                 Catch ex As Exception
                     e.Result = New Object() {False, CoreV4.CoreFunctions.GetCompleteErrorText(ex)}
                     ' If the schema cannot be read, the work ends before any data is fetched.
+                    dbConnection.Close()
                     Exit Sub
                 End Try
 
                 'Check for cancellation
                 If ReadDataBGW.CancellationPending Then
                     e.Result = New Object() {False, ""}
+                    dbConnection.Close()
                 Else
                     Try
                         Dim dsData As New DataSet
@@ -217,16 +220,19 @@ Partial Public Class AnalysisDataCollection
                         If ReadDataBGW.CancellationPending Then
                             e.Result = New Object() {False, ""}
                         Else
-                            'Bind the data to the grid
-                            dgAnalysis.DataSource = dsData.Tables(0)
+                            Dim BindGrid As New System.Windows.Forms.MethodInvoker(Sub()
+                                                                                 'Bind the data to the grid
+                                                                                 dgAnalysis.DataSource = dsData.Tables(0)
 
-                            dgAnalysis.DisplayLayout.Override.AllowRowSummaries = Infragistics.Win.UltraWinGrid.AllowRowSummaries.True
+                                                                                 dgAnalysis.DisplayLayout.Override.AllowRowSummaries = Infragistics.Win.UltraWinGrid.AllowRowSummaries.True
 
-                            'Identify RTF fields and reasign the datafilter
-                            FindRTFFields(dsData)
-                            For Each intIndex As Integer In rtfColumnList
-                                dgAnalysis.DisplayLayout.Bands(0).Columns(intIndex).Editor.DataFilter = New rtfDataFilter(dsSchemaInfo.Tables(0))
-                            Next
+                                                                                 'Identify RTF fields and reasign the datafilter
+                                                                                 FindRTFFields(dsData)
+                                                                                 For Each intIndex As Integer In rtfColumnList
+                                                                                     dgAnalysis.DisplayLayout.Bands(0).Columns(intIndex).Editor.DataFilter = New rtfDataFilter(dsSchemaInfo.Tables(0))
+                                                                                 Next
+                                                                             End Sub)
+                            If Me.InvokeRequired Then Me.Invoke(BindGrid) Else BindGrid()
 
 
                             If ReadDataBGW.CancellationPending Then
@@ -296,6 +302,7 @@ Partial Public Class AnalysisDataCollection
                     EnableSQL = True
 
                     txtSQLMessage.Text = ds.Tables(0).Rows(0)("ErrorDsc")
+                    AnalysisBase.Console.LoadingCircle.Active = False
                     UpdateStatusPanel("Process", "Data Read Failed - " & ds.Tables(0).Rows(0)("ErrorDsc"))
                     dgAnalysis.DataSource = Nothing
 
@@ -329,13 +336,20 @@ Partial Public Class AnalysisDataCollection
                 EnableSQL = True
 
                 txtSQLMessage.Text = e.Result(1)
+                AnalysisBase.Console.LoadingCircle.Active = False
                 UpdateStatusPanel("Process", "Data Read Failed - " & e.Result(1))
                 dgAnalysis.DataSource = Nothing
 
                 RaiseEvent DataRead(Me, New ReadReportData_EventArgs(False, e.Result(1)))
             End If
         Catch ex As Exception
+            EnableSQL = True
+            txtSQLMessage.Text = CoreV4.CoreFunctions.GetCompleteErrorText(ex)
+            AnalysisBase.Console.LoadingCircle.Active = False
+            UpdateStatusPanel("Process", "Data Read Failed - " & txtSQLMessage.Text)
+            dgAnalysis.DataSource = Nothing
 
+            RaiseEvent DataRead(Me, New ReadReportData_EventArgs(False, txtSQLMessage.Text))
         End Try
 
     End Sub
@@ -497,6 +511,10 @@ Partial Public Class AnalysisDataCollection
     End Sub
 #Region "Textparser"
     Private Sub TextParser_Progress(ByVal sender As Object, ByVal EventArgs As TextParserProgressEventArgs)
+        If Me.InvokeRequired Then
+            Me.Invoke(New System.Windows.Forms.MethodInvoker(Sub() TextParser_Progress(sender, EventArgs)))
+            Return
+        End If
         ' The bar wraps to 0 at its maximum, so it shows activity rather than a percentage.
         If AnalysisBase.Console.StatusBar.Panels("ProgressBar").ProgressBarInfo.Value = AnalysisBase.Console.StatusBar.Panels("ProgressBar").ProgressBarInfo.Maximum Then
             AnalysisBase.Console.StatusBar.Panels("ProgressBar").ProgressBarInfo.Value = 0
