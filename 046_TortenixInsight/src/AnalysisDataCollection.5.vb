@@ -74,7 +74,7 @@ Partial Public Class AnalysisDataCollection
         Try
             wbExcel = Workbook.Load(ParentWorkspace.Connection.FileName)
         Catch ex As System.IO.FileNotFoundException
-            Exit Sub
+            Throw
 
         End Try
 
@@ -139,6 +139,12 @@ Partial Public Class AnalysisDataCollection
 
 
                         End If
+                        Dim sBaseName As String = sColumnName
+                        Dim iSuffix As Integer = 1
+                        Do While dtExcel.Columns.Contains(sColumnName)
+                            iSuffix += 1
+                            sColumnName = sBaseName & "_" & CStr(iSuffix)
+                        Loop
                         Try
                             ' A format string starting with "0" gives a Decimal column. Only the
                             ' exact format "m/d/yy" gives a DateTime column. Anything else stays a
