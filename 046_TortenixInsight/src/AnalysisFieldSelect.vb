@@ -254,31 +254,32 @@ Public Class AnalysisFieldSelect
         'Check if field already exists on line-> if so don't add it
         '-----------------------------------------------------------------------------
         Try
-            Dim g = Me.CreateGraphics
-            Dim intTotal As Integer = 0
-            For Each ctrl As Control In pnl.Controls
-                ' Duplicates are found by name, so only the same table and field on the same panel
-                ' count. The same field may still sit on other lines.
-                If ctrl.Name = tblName & "_" & fldName Then
-                    Exit Sub
-                Else
-                    ' Adding 0.99 before Int rounds each measured width up. For example, widths of
-                    ' 40.2 and 55.0 become 41 and 55, so the next label starts at 96. Placement
-                    ' uses the measured text width, not each label's Width property.
-                    intTotal = intTotal + Int(g.MeasureString(ctrl.Text, ctrl.Font).Width + 0.99)
-                End If
-            Next
+            Using g = Me.CreateGraphics
+                Dim intTotal As Integer = 0
+                For Each ctrl As Control In pnl.Controls
+                    ' Duplicates are found by name, so only the same table and field on the same panel
+                    ' count. The same field may still sit on other lines.
+                    If ctrl.Name = tblName & "_" & fldName Then
+                        Exit Sub
+                    Else
+                        ' Adding 0.99 before Int rounds each measured width up. For example, widths of
+                        ' 40.2 and 55.0 become 41 and 55, so the next label starts at 96. Placement
+                        ' uses the measured text width, not each label's Width property.
+                        intTotal = intTotal + Int(g.MeasureString(ctrl.Text, ctrl.Font).Width + 0.99)
+                    End If
+                Next
 
-            Dim aFieldLabel As New Infragistics.Win.Misc.UltraLabel
-            'Create a new field
-            '-----------------------------------------------------------------------------
-            aFieldLabel.Name = tblName & "_" & fldName
-            aFieldLabel.Text = "<" & tblName & "_" & fldName & ">"
-            aFieldLabel.Left = intTotal
-            ' The width is the rounded text width plus 3, so the text is not clipped.
-            aFieldLabel.Width = Int(g.MeasureString(aFieldLabel.Text, aFieldLabel.Font).Width + 0.99) + 3
+                Dim aFieldLabel As New Infragistics.Win.Misc.UltraLabel
+                'Create a new field
+                '-----------------------------------------------------------------------------
+                aFieldLabel.Name = tblName & "_" & fldName
+                aFieldLabel.Text = "<" & tblName & "_" & fldName & ">"
+                aFieldLabel.Left = intTotal
+                ' The width is the rounded text width plus 3, so the text is not clipped.
+                aFieldLabel.Width = Int(g.MeasureString(aFieldLabel.Text, aFieldLabel.Font).Width + 0.99) + 3
 
-            pnl.Controls.Add(aFieldLabel)
+                pnl.Controls.Add(aFieldLabel)
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -332,7 +333,7 @@ Public Class AnalysisFieldSelect
                 'Look if the column exists
                 For Each drFld As DataRow In tblAvailableFields.Rows
                     ' The comparison ignores case.
-                    If (drFld("FieldName").ToLower = strFld.ToLower) Then
+                    If (Not CBool(drFld("FieldAllocated"))) AndAlso (drFld("FieldName").ToLower = strFld.ToLower) Then
                         ' Marking the row allocated hides it from the available-fields grid.
                         drFld("FieldAllocated") = True
                         AllocateField(pnl, drFld("TableName"), drFld("FieldName"))
@@ -350,7 +351,7 @@ Public Class AnalysisFieldSelect
                 For Each drFld As DataRow In tblAvailableFields.Rows
                     ' A "%" entry drops its first character and matches any field containing the
                     ' rest. For example, "%Name" matches "FirstName" as readily as "BusinessName".
-                    If (drFld("FieldName").ToLower.IndexOf(Mid(strFld.ToLower, 2)) >= 0) Then
+                    If (Not CBool(drFld("FieldAllocated"))) AndAlso (drFld("FieldName").ToLower.IndexOf(Mid(strFld.ToLower, 2)) >= 0) Then
                         drFld("FieldAllocated") = True
                         AllocateField(pnl, drFld("TableName"), drFld("FieldName"))
                         Exit Sub
@@ -367,7 +368,7 @@ Public Class AnalysisFieldSelect
                 For Each drFld As DataRow In tblAvailableFields.Rows
                     ' A plain entry that had no exact match falls back to a substring match, so
                     ' "LastName" can pick "ContactLastName".
-                    If (drFld("FieldName").ToLower.IndexOf(strFld.ToLower) >= 0) Then
+                    If (Not CBool(drFld("FieldAllocated"))) AndAlso (drFld("FieldName").ToLower.IndexOf(strFld.ToLower) >= 0) Then
                         drFld("FieldAllocated") = True
                         AllocateField(pnl, drFld("TableName"), drFld("FieldName"))
                         Exit Sub
@@ -549,6 +550,9 @@ Public Class AnalysisFieldSelect
         If FieldSelectMode = FieldSelectModeEnum.DataFields Then
             'Auto-setup DataFields mode 2 lines
             pnlLine10.Controls.Clear()
+            For Each drFld As DataRow In tblAvailableFields.Rows
+                drFld("FieldAllocated") = False
+            Next
             AutoAllocateField(pnlLine10, "LastName|ContactLastName")
             AutoAllocateField(pnlLine10, "FirstName|ContactFirstName")
         ElseIf FieldSelectMode = FieldSelectModeEnum.NameAndAddress Then
@@ -562,6 +566,9 @@ Public Class AnalysisFieldSelect
             pnlLine7.Controls.Clear()
             pnlLine8.Controls.Clear()
             pnlLine9.Controls.Clear()
+            For Each drFld As DataRow In tblAvailableFields.Rows
+                drFld("FieldAllocated") = False
+            Next
 
             AutoAllocateField(pnlLine1, "Title|ContactTitle")
             AutoAllocateField(pnlLine1, "FirstName|ContactFirstName")
