@@ -27,8 +27,8 @@ Public Class AnalysisWorkspace
     Private Property WorkspaceFileName() As String
     ''' <summary>
     ''' True from Open(Filename) until the end of PostDataReadOperations. It decides whether the
-    ''' post-read pass records the current grid columns or applies those read from the file. Nothing
-    ''' else clears it.
+    ''' post-read pass records the current grid columns or applies those read from the file. A failed
+    ''' load in Open(Filename) also clears it.
     ''' </summary>
     Private DeSerialisingAWorkspace As Boolean = False
 #End Region
@@ -71,7 +71,7 @@ Public Class AnalysisWorkspace
             SQL)
 
 
-        If SourceAnalysisDataCollection Is Nothing Then PrimaryDataCollectionKey = AnalysisDataCollection.Key
+        If SourceAnalysisDataCollection Is Nothing AndAlso AnalysisDataCollection IsNot Nothing Then PrimaryDataCollectionKey = AnalysisDataCollection.Key
 
         Return AnalysisDataCollection
 
@@ -153,7 +153,7 @@ Public Class AnalysisWorkspace
 
         Me.Open(AnalysisDataCollection)
 
-        PrimaryDataCollectionKey = AnalysisDataCollection.Key
+        If AnalysisDataCollection IsNot Nothing Then PrimaryDataCollectionKey = AnalysisDataCollection.Key
 
         Return AnalysisDataCollection
 
@@ -222,9 +222,12 @@ Public Class AnalysisWorkspace
         Settings.IgnoreWhitespace = True
         Settings.IgnoreComments = True
 
+        Dim ExistingKeys As New List(Of Guid)(AnalysisDataCollections.Keys)
+        Dim Stream As IO.FileStream = Nothing
+        Dim reader As Xml.XmlReader = Nothing
         Try
-            Dim Stream As New IO.FileStream(Filename, IO.FileMode.Open, IO.FileAccess.Read)
-            Dim reader As Xml.XmlReader = Xml.XmlReader.Create(Stream, Settings)
+            Stream = New IO.FileStream(Filename, IO.FileMode.Open, IO.FileAccess.Read)
+            reader = Xml.XmlReader.Create(Stream, Settings)
 
             ' MoveToContent skips the declaration, whitespace and comments, leaving the reader on
             ' the Workspace element whose attributes are read first.
@@ -241,8 +244,15 @@ Public Class AnalysisWorkspace
 
             Return AnalysisDataCollection
         Catch ex As Exception
+            DeSerialisingAWorkspace = False
+            For Each Key As Guid In New List(Of Guid)(AnalysisDataCollections.Keys)
+                If Not ExistingKeys.Contains(Key) Then AnalysisDataCollections.Remove(Key)
+            Next
             CoreFunctions.ShowErrorMessage(ex.Message, "Open Workspace")
             Return Nothing
+        Finally
+            If reader IsNot Nothing Then reader.Close()
+            If Stream IsNot Nothing Then Stream.Close()
         End Try
 
     End Function
@@ -597,17 +607,17 @@ Public Class AnalysisWorkspace
                     If row.Cells(GroupByColumn).Value Is System.DBNull.Value Then
                         ' A null column-label value is matched with is null instead of a
                         ' comparison.
-                        myValue2 = SourceAnalysisDataCollection.DataSource.Tables(0).Compute(String.Format("sum([{0}])", SummaryColumnKey), String.Format("[{0}] is null and [{1}] ='{2}'", ColumnLabelColumnKey, RowLabelColumnKey, str.ToString.Replace("'", "''")))
+                        myValue2 = SourceAnalysisDataCollection.DataSource.Tables(0).Compute(String.Format("sum([{0}])", SummaryColumnKey), String.Format("[{0}] is null and {1}", ColumnLabelColumnKey, PivotLabelFilter(RowLabelColumnKey, RowLabelColumn.Header.Caption, str)))
                     Else
                         ' Only string values have their single quotes doubled; other values are
                         ' inserted in their default string form.
                         If AnalysisDatatable.Columns(ColumnLabelColumnKey).DataType Is GetType(System.String) Then
 
-                            myValue2 = SourceAnalysisDataCollection.DataSource.Tables(0).Compute(String.Format("sum([{0}])", SummaryColumnKey), String.Format("[{0}]='{1}' and [{2}]='{3}'", ColumnLabelColumnKey, row.Cells(GroupByColumn).Value.ToString.Replace("'", "''"), RowLabelColumnKey, str.ToString.Replace("'", "''")))
+                            myValue2 = SourceAnalysisDataCollection.DataSource.Tables(0).Compute(String.Format("sum([{0}])", SummaryColumnKey), String.Format("[{0}]='{1}' and {2}", ColumnLabelColumnKey, row.Cells(GroupByColumn).Value.ToString.Replace("'", "''"), PivotLabelFilter(RowLabelColumnKey, RowLabelColumn.Header.Caption, str)))
 
                         Else
 
-                            myValue2 = SourceAnalysisDataCollection.DataSource.Tables(0).Compute(String.Format("sum([{0}])", SummaryColumnKey), String.Format("[{0}]='{1}' and [{2}]='{3}'", ColumnLabelColumnKey, row.Cells(GroupByColumn).Value, RowLabelColumnKey, str.ToString.Replace("'", "''")))
+                            myValue2 = SourceAnalysisDataCollection.DataSource.Tables(0).Compute(String.Format("sum([{0}])", SummaryColumnKey), String.Format("[{0}]='{1}' and {2}", ColumnLabelColumnKey, row.Cells(GroupByColumn).Value, PivotLabelFilter(RowLabelColumnKey, RowLabelColumn.Header.Caption, str)))
 
 
                         End If
@@ -949,6 +959,16 @@ Public Class AnalysisWorkspace
 
     End Sub
 
+    ''' <summary>
+    ''' Filter for one pivot column label; the null and blank placeholder names match null and
+    ''' empty values.
+    ''' </summary>
+    Private Function PivotLabelFilter(ByVal ColumnKey As String, ByVal Caption As String, ByVal Label As String) As String
+        If Label = Trim(Caption & "_NullValue").ToLower Then Return String.Format("[{0}] is null", ColumnKey)
+        If Label = Trim(Caption & "_Blank").ToLower Then Return String.Format("[{0}]=''", ColumnKey)
+        Return String.Format("[{0}]='{1}'", ColumnKey, Label.Replace("'", "''"))
+    End Function
+
     Private Sub AnalysisDataCollection_TabTypeChanged(ByVal NewTabType As AnalysisBase.TabType)
         RaiseEvent TabTypeChanged(NewTabType)
     End Sub
@@ -1042,36 +1062,39 @@ Public Class AnalysisWorkspace
 
         ' Create replaces any existing file at this path.
         writer = Xml.XmlWriter.Create(FileName, Settings)
+        Try
 
-        writer.WriteStartElement("Workspace")
-        ' The name is the parent tab's text, so this control must sit directly on an
-        ' UltraTabPageControl, as the save dialogs also require.
-        writer.WriteAttributeString("Name", CType(Me.Parent, Infragistics.Win.UltraWinTabControl.UltraTabPageControl).Tab.Text)
-        writer.WriteAttributeString("PrimaryDataCollectionKey", PrimaryDataCollectionKey.ToString)
+            writer.WriteStartElement("Workspace")
+            ' The name is the parent tab's text, so this control must sit directly on an
+            ' UltraTabPageControl, as the save dialogs also require.
+            writer.WriteAttributeString("Name", CType(Me.Parent, Infragistics.Win.UltraWinTabControl.UltraTabPageControl).Tab.Text)
+            writer.WriteAttributeString("PrimaryDataCollectionKey", PrimaryDataCollectionKey.ToString)
 
-        Connection.WriteConnection(writer)
+            Connection.WriteConnection(writer)
 
-        If Me.SQL <> "" Then
-            writer.WriteStartElement("SQL")
-            writer.WriteAttributeString("Text", Me.SQL)
-            writer.WriteEndElement()  '' SQL
-        End If
+            If Me.SQL <> "" Then
+                writer.WriteStartElement("SQL")
+                writer.WriteAttributeString("Text", Me.SQL)
+                writer.WriteEndElement()  '' SQL
+            End If
 
-        writer.WriteStartElement("AnalysisDataCollections")
+            writer.WriteStartElement("AnalysisDataCollections")
 
-        ' Collections are written in tab order. Reading resolves SourceKey only against
-        ' collections read earlier, so a source tab must come before every tab derived from it.
-        For Each tab As Infragistics.Win.UltraWinTabControl.UltraTab In Me.tcWorkspace.Tabs
-            Dim AnalysisDataCollection As AnalysisDataCollection = CType(tab.TabPage.Controls(0), AnalysisDataCollection)
-            Me.SerialiseDataCollection(writer, AnalysisDataCollection)
-        Next
+            ' Collections are written in tab order. Reading resolves SourceKey only against
+            ' collections read earlier, so a source tab must come before every tab derived from it.
+            For Each tab As Infragistics.Win.UltraWinTabControl.UltraTab In Me.tcWorkspace.Tabs
+                Dim AnalysisDataCollection As AnalysisDataCollection = CType(tab.TabPage.Controls(0), AnalysisDataCollection)
+                Me.SerialiseDataCollection(writer, AnalysisDataCollection)
+            Next
 
-        writer.WriteEndElement()  '' AnalysisDataCollections
+            writer.WriteEndElement()  '' AnalysisDataCollections
 
-        writer.WriteEndElement()  '' Workspace
+            writer.WriteEndElement()  '' Workspace
 
-        writer.Flush()
-        writer.Close()
+            writer.Flush()
+        Finally
+            writer.Close()
+        End Try
 
     End Sub
 
@@ -1265,6 +1288,10 @@ Public Class AnalysisWorkspace
                             AnalysisDataCollection.DerivedType = AnalysisDataCollection.enumDerivedType.Summary
                         Case "dataset"
                             AnalysisDataCollection.DerivedType = AnalysisDataCollection.enumDerivedType.Dataset
+                        Case "pivot"
+                            AnalysisDataCollection.DerivedType = AnalysisDataCollection.enumDerivedType.Pivot
+                        Case "crossreference"
+                            AnalysisDataCollection.DerivedType = AnalysisDataCollection.enumDerivedType.CrossReference
                         Case Else
                             AnalysisDataCollection.DerivedType = AnalysisDataCollection.enumDerivedType.None
                     End Select
