@@ -439,7 +439,7 @@ Public Class BasicFormControl
     Public Sub New(Parent As ReportElement, Name As String)
         ' FormControlType is left at the enum's zero value, because only the other constructor
         ' sets it.
-        MyBase.New(Parent, DisplayObjectTypeEnum.Shape, Name)
+        MyBase.New(Parent, DisplayObjectTypeEnum.FormControl, Name)
     End Sub
 
     Public Overridable Sub CloneFormControl(ByVal ClonedFormControl As BasicFormControl)
