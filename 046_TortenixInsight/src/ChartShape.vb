@@ -114,8 +114,9 @@ Public Class ChartShape
     Public Overloads Sub CloneShape(ByVal ClonedShape As ChartShape)
         MyBase.CloneShape(ClonedShape)
         ' Shares the same ChartSetting instance, so editing the setting on one chart changes the
-        ' other. ChartData is left as the clone already has it.
+        ' other. ChartData is shared the same way.
         ClonedShape.ChartSetting = ChartSetting
+        ClonedShape.ChartData = ChartData
         ClonedShape.ChartBorder = ChartBorder
         ClonedShape.BorderStroke = BorderStroke
         ClonedShape.BorderStrokeThickness = BorderStrokeThickness
