@@ -138,7 +138,7 @@ Public Class DesignUIElementExplorer
                 Dim Node As Infragistics.Win.UltraWinTree.UltraTreeNode
 
                 Node = e.NewSelections.Item(0)
-                If Node.Key Is Nothing Then Exit Sub
+                If Node.Tag Is Nothing Then Exit Sub
 
                 RaiseEvent UIElementSelected(Me, New DesignUIElementExplorer_ReportItemSelected_EventArgs(CType(Node.Tag, ReportElement)))
 
