@@ -36,7 +36,7 @@ Public Class DesignUIElementPropertyGrid
     ''' value.
     ''' </summary>
     Private Sub PropertyGrid_PropertyValueChanged(ByVal s As Object, ByVal e As System.Windows.Forms.PropertyValueChangedEventArgs) Handles PropertyGrid.PropertyValueChanged
-        RaiseEvent PropertyModified(Me, New UIElementPropertyGrid_Modified_EventArgs(CType(Me.PropertyGrid.SelectedObjects, ReportElement()), e.ChangedItem.PropertyDescriptor.Name, e.ChangedItem.Value))
+        RaiseEvent PropertyModified(Me, New UIElementPropertyGrid_Modified_EventArgs(Me.PropertyGrid.SelectedObjects.OfType(Of ReportElement)().ToArray(), e.ChangedItem.PropertyDescriptor.Name, e.ChangedItem.Value))
     End Sub
 
 End Class
