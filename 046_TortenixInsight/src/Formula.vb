@@ -264,7 +264,7 @@ Public Class PropertyFormula
     ''' <param name="DefaultValue">The default value</param>
     ''' <param name="FormulaText">The formula text</param>
     Public Sub New(ByVal ReportElement As ReportElement, ByVal PropertyName As String, ByVal DefaultValue As String, ByVal FormulaText As String)
-        MyBase.New(ReportElement, PropertyName, GetType(Boolean), DefaultValue, FormulaText)
+        MyBase.New(ReportElement, PropertyName, GetType(String), DefaultValue, FormulaText)
     End Sub
 
     ''' <summary>
