@@ -56,7 +56,15 @@ Public Class InsightCompiler
         m_FormulaText = FormulaText
         ' Compilation always starts from the primary report, even when the formula belongs to a
         ' sub-report.
-        Return Me.Compile(DataSource, Report.PrimaryReport)
+        Try
+            Return Me.Compile(DataSource, Report.PrimaryReport)
+        Finally
+            m_ReportName = Nothing
+            m_ElementName = Nothing
+            m_PropertyName = Nothing
+            m_DataType = Nothing
+            m_FormulaText = Nothing
+        End Try
     End Function
 
     Public Function Compile(ByVal DataSource As DataSet, ByVal Report As InsightReport) As Boolean
@@ -80,6 +88,7 @@ Public Class InsightCompiler
         sb = New System.Text.StringBuilder("")
         ' The primary report goes in first, and FindSubReports then appends the sub-reports.
         ' BuildHeader depends on the full list.
+        ReportList.Clear()
         ReportList.Add(Report)
         FindSubReports(Report)
 
@@ -97,8 +106,8 @@ Public Class InsightCompiler
         Try
 
             oResults = provider.CompileAssemblyFromSource(Params, New String() {sb.ToString()})
-            ' The collection also holds warnings, so a warning alone leads here too.
-            If oResults.Errors.Count Then
+            ' The collection also holds warnings; only real errors lead here.
+            If oResults.Errors.HasErrors Then
                 m_oCompilerErrors = oResults.Errors
                 Throw New Exception("Compile Errors")
             End If
