@@ -317,10 +317,14 @@ Public Class InsightReport
 
     Public Sub New(ByVal ReportDesign As InsightReport)
         MyBase.New(ReportDesign)
-        ' SQL, Connection, SectionPerRecord, IncludeReportName and PublishDocumentContactType are
-        ' not copied below, so they keep these defaults.
+        ' Defaults are set first, then the design settings below are copied over them.
         SetDefaults()
         Me.Template = ReportDesign.Template
+        Me.SQL = ReportDesign.SQL
+        Me.Connection = ReportDesign.Connection
+        Me.SectionPerRecord = ReportDesign.SectionPerRecord
+        Me.IncludeReportName = ReportDesign.IncludeReportName
+        Me.PublishDocumentContactType = ReportDesign.PublishDocumentContactType
         Me.PublishContactIDColumn = ReportDesign.PublishContactIDColumn
         Me.PublishEmailColumn = ReportDesign.PublishEmailColumn
         Me.PublishSMSColumn = ReportDesign.PublishSMSColumn
