@@ -358,17 +358,18 @@ Public Class ReportImage
         ' Create the ms
         Using ms As New IO.MemoryStream(ImageArray)
           ' Recreate the bitmap
-          Dim newBitmap As New Bitmap(ms)
-          ' Save in the format of the chosen extension
-          Select Case IO.Path.GetExtension(file).ToLower
-            ' The extension is compared lowercased; any other extension writes nothing.
-            Case ".png"
-              newBitmap.Save(file, System.Drawing.Imaging.ImageFormat.Png)
-            Case ".bmp"
-              newBitmap.Save(file, System.Drawing.Imaging.ImageFormat.Bmp)
-            Case ".jpg"
-              newBitmap.Save(file, System.Drawing.Imaging.ImageFormat.Jpeg)
-          End Select
+          Using newBitmap As New Bitmap(ms)
+            ' Save in the format of the chosen extension
+            Select Case IO.Path.GetExtension(file).ToLower
+              ' The extension is compared lowercased; any other extension writes nothing.
+              Case ".png"
+                newBitmap.Save(file, System.Drawing.Imaging.ImageFormat.Png)
+              Case ".bmp"
+                newBitmap.Save(file, System.Drawing.Imaging.ImageFormat.Bmp)
+              Case ".jpg"
+                newBitmap.Save(file, System.Drawing.Imaging.ImageFormat.Jpeg)
+            End Select
+          End Using
           ms.Close()
         End Using
       End If
@@ -386,7 +387,9 @@ Public Class ReportImage
         ' Only images taller than MaxHeight change; shorter ones keep their original bytes and
         ' type.
         If newBitmap.Size.Height > MaxHeight Then
-          newBitmap = CoreV4.CoreFunctions.ResizeImage(newBitmap, MaxHeight)
+          Dim resizedBitmap As Bitmap = CoreV4.CoreFunctions.ResizeImage(newBitmap, MaxHeight)
+          If resizedBitmap IsNot newBitmap Then newBitmap.Dispose()
+          newBitmap = resizedBitmap
           ' convert back to jpg
           Dim newMS As New IO.MemoryStream
           newBitmap.Save(newMS, System.Drawing.Imaging.ImageFormat.Jpeg)
@@ -402,6 +405,7 @@ Public Class ReportImage
           ' match.
           ImageType = ReportTypes.ImageTypeEnum.JPG
         End If
+        newBitmap.Dispose()
         ms.Close()
       End Using
     End If
