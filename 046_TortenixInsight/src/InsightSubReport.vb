@@ -137,6 +137,7 @@ Public Class InsightSubReport
       .PageHeight = Me.PageHeight
       .DynamicHeight = Me.DynamicHeight
       .DisplayIfNoData = Me.DisplayIfNoData
+      .LinkFilter = Me.LinkFilter
       .EvaluateClassInstance = Me.EvaluateClassInstance
 
       ' Then clone subclassed objects
