@@ -213,13 +213,13 @@ Partial Public Class LabelDocument
 			lLabel.Text = lString.ToString
 			lLabel.Background = Me.LabelDesign.Background
 			lLabel.Foreground = Me.LabelDesign.Foreground
-			' Rows step by the label height, which is 1.05 times the pitch, not by the pitch
-			' itself. With a pitch of 100 the height is 105, so row 3 starts at 210 plus both top
+			' Rows step by the pitch itself, not by the label height, which is 1.05 times the
+			' pitch. With a pitch of 100, row 3 starts at 200 plus both top
 			' margins, less 20.
-			lLabel.Top = CShort((lLabelRow - 1) * lLabel.Height + Me.LabelDesign.TopMargin + Me.LabelDesign.PageTopMargin - 20)
-			' Columns step by the enlarged width in the same way; CShort throws OverflowException
+			lLabel.Top = CShort((lLabelRow - 1) * Me.LabelDesign.VirticalPitch + Me.LabelDesign.TopMargin + Me.LabelDesign.PageTopMargin - 20)
+			' Columns step by the pitch in the same way; CShort throws OverflowException
 			' if a position passes 32767.
-			lLabel.Left = CShort((lLabelColumn - 1) * lLabel.Width + Me.LabelDesign.LeftMargin + Me.LabelDesign.PageLeftMargin - 20)
+			lLabel.Left = CShort((lLabelColumn - 1) * Me.LabelDesign.HorizontalPitch + Me.LabelDesign.LeftMargin + Me.LabelDesign.PageLeftMargin - 20)
 			lPage.Children.Add(lLabel)
 
 			' The percentage is taken before the label counts as done: with 4 records it reports
