@@ -474,7 +474,7 @@ Partial Public Class frmLetterWizard
         Else
             pnlNewDefinition.Visible = False
             txtLetterName.Visible = False
-            lblLetterName.Visible = True
+            lblLetterName.Visible = False
         End If
 
     End Sub
