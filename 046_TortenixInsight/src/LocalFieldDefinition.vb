@@ -16,7 +16,7 @@ Public Class LocalFieldDefinition
         If DataType Is GetType(String) Then
             Return CStr(DataValue)
         Else
-            Return DataValue.ToString
+            Return If(DataValue Is Nothing, "", DataValue.ToString)
         End If
     End Function
 
@@ -31,9 +31,13 @@ Public Class LocalFieldDefinition
                 rtn = CStr(DataValue).Replace("""", """""")
                 Dim n As Integer = rtn.IndexOf(Chr(13))
                 Do Until n < 0
-                    ' Each CR is treated as the start of a CR LF pair, and both characters become
+                    ' A CR LF pair, or a lone CR, becomes
                     ' a break in the literal. Example: a, CR, LF, b gives a" & vbCrLf & "b.
-                    rtn = Mid(rtn, 1, n) & """ & vbCrLf & """ & Mid(rtn, n + 3)
+                    If n + 1 < rtn.Length AndAlso rtn.Chars(n + 1) = Chr(10) Then
+                        rtn = Mid(rtn, 1, n) & """ & vbCrLf & """ & Mid(rtn, n + 3)
+                    Else
+                        rtn = Mid(rtn, 1, n) & """ & vbCr & """ & Mid(rtn, n + 2)
+                    End If
                     n = rtn.IndexOf(Chr(13))
                 Loop
             End If
