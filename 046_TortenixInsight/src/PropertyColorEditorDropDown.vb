@@ -25,7 +25,8 @@ Public Class PropertyColorEditorDropDown
             Dim x = boundsInfo.GetValue(objAccessible, Nothing)
             Dim bounds As Drawing.Rectangle = x
             Dim svc As New PropertyColorEditorService(bounds)
-            Dim color1 = System.Drawing.Color.FromName(System.Windows.Media.SolidColorBrush.ColorProperty.Name)
+            Dim valueBrush = CType(value, System.Windows.Media.SolidColorBrush)
+            Dim color1 = System.Drawing.Color.FromArgb(valueBrush.Color.A, valueBrush.Color.R, valueBrush.Color.G, valueBrush.Color.B)
             Dim Y = ctrl.EditValue(svc, color1)
             Dim newcolor As Drawing.Color = Y
 
@@ -52,7 +53,9 @@ Public Class PropertyColorEditorDropDown
             Dim brush As System.Windows.Media.SolidColorBrush = CType(e.Value, System.Windows.Media.SolidColorBrush)
             ' Alpha is carried over, so a semi-transparent brush paints as semi-transparent.
             Dim c As Drawing.Color = Drawing.Color.FromArgb(brush.Color.A, brush.Color.R, brush.Color.G, brush.Color.B)
-            e.Graphics.FillRectangle(New SolidBrush(c), e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
+            Using swatchBrush As New SolidBrush(c)
+                e.Graphics.FillRectangle(swatchBrush, e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
+            End Using
         End If
     End Sub
 
