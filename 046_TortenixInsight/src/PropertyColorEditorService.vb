@@ -160,12 +160,12 @@ Class PropertyColorEditorService
         End If
 
 
-        ' Flips above when it won't fit below. Owner Y 900, control 150, holder 150, max 1040:
-        ' 1200 > 1040, so Y becomes 750; otherwise Y moves down by the control height.
-        If pointDropDownLocation.Y + _ColorPickerCtl.Height + _DropDownHolder.Height > _virtualMaxY Then
+        ' Flips above when it won't fit below. Owner Y 900, owner height 150, holder 150, max 1040:
+        ' 1200 > 1040, so Y becomes 750; otherwise Y moves down by the owner height.
+        If pointDropDownLocation.Y + _ownerRect.Height + _DropDownHolder.Height > _virtualMaxY Then
             pointDropDownLocation.Offset(0, -_DropDownHolder.Height)
         Else
-            pointDropDownLocation.Offset(0, _ColorPickerCtl.Height)
+            pointDropDownLocation.Offset(0, _ownerRect.Height)
         End If
 
         '' lastly, set the drop down location.
