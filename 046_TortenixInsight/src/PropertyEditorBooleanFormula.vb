@@ -19,6 +19,7 @@ Public Class PropertyEditorBooleanFormula
         ListBox.Items.Add("False")
         ListBox.Items.Add("Formula")
         CurBooleanFormula = CurrentValue
+        NewFormula = CurBooleanFormula.FormulaText
         ' Any value whose text is neither "True" nor "False" is shown as Formula.
         If CurBooleanFormula.ToString = "True" Then
             ListBox.SelectedIndex = 0
