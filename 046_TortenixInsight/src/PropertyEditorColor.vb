@@ -18,9 +18,9 @@ Public Class PropertyEditorColor
 
     Protected Overrides Function GetEditedValue(ByVal EditControl As System.Windows.Forms.Control, ByVal PropertyName As String, ByVal OldValue As Object) As Object
         Dim pickerColor As System.Drawing.Color = ColorPicker.Value
-        ' FromRgb drops alpha, so the new brush is always opaque; a half-transparent red comes
-        ' back as solid red.
-        Dim NewColorbrush As New System.Windows.Media.SolidColorBrush(System.Windows.Media.Color.FromRgb(pickerColor.R, pickerColor.G, pickerColor.B))
+        ' FromArgb keeps alpha, so a half-transparent red comes
+        ' back as half-transparent red.
+        Dim NewColorbrush As New System.Windows.Media.SolidColorBrush(System.Windows.Media.Color.FromArgb(pickerColor.A, pickerColor.R, pickerColor.G, pickerColor.B))
         Return NewColorbrush
     End Function
 
@@ -35,7 +35,9 @@ Public Class PropertyEditorColor
         If e.Value IsNot Nothing AndAlso e.Value.[GetType]() Is GetType(System.Windows.Media.SolidColorBrush) Then
             Dim brush As System.Windows.Media.SolidColorBrush = CType(e.Value, System.Windows.Media.SolidColorBrush)
             Dim c As System.Drawing.Color = System.Drawing.Color.FromArgb(brush.Color.A, brush.Color.R, brush.Color.G, brush.Color.B)
-            e.Graphics.FillRectangle(New System.Drawing.SolidBrush(c), e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
+            Using fillBrush As New System.Drawing.SolidBrush(c)
+                e.Graphics.FillRectangle(fillBrush, e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
+            End Using
         End If
     End Sub
 
