@@ -145,7 +145,7 @@ Public Class DesignUIBorder
                 UpdateBorders()
 
             Case DisplayObjectTypeEnum.Shape
-                Select Case CType(m_ReportUIDisplayObject.DisplayObject, ChartShape).ShapeType
+                Select Case CType(m_ReportUIDisplayObject.DisplayObject, BasicShape).ShapeType
                     Case ShapeTypeEnum.Chart
                         If Me.ChartShape.BorderStroke.ToString = "#00FFFFFF" Then Me.ChartShape.BorderStroke = Field.Foreground
 
@@ -243,7 +243,7 @@ Public Class DesignUIBorder
             ' A chart draws all four sides and corners together, controlled only by ChartBorder.
             ' The per-side border types are not read. Non-chart shapes change nothing here.
             Case DisplayObjectTypeEnum.Shape
-                Select Case CType(m_ReportUIDisplayObject.DisplayObject, ChartShape).ShapeType
+                Select Case CType(m_ReportUIDisplayObject.DisplayObject, BasicShape).ShapeType
                     Case ShapeTypeEnum.Chart
                         If Me.ChartShape.ChartBorder = True Then
 
@@ -318,7 +318,8 @@ Public Class DesignUIBorder
         End If
 
         'TOP LEFT CORNER
-        If DisplayObjectBorder.TopBorder = BorderTypeEnum.SingleLine And DisplayObjectBorder.LeftBorder = BorderTypeEnum.SingleLine Then
+        If (DisplayObjectBorder.TopBorder = BorderTypeEnum.SingleLine Or DisplayObjectBorder.TopBorder = BorderTypeEnum.DoubleLine) _
+            And (DisplayObjectBorder.LeftBorder = BorderTypeEnum.SingleLine Or DisplayObjectBorder.LeftBorder = BorderTypeEnum.DoubleLine) Then
             UpdateCorner(InnerTopLeftCorner, DisplayObjectBorder.BorderStroke, -1, 1, -1, -1, 0, -1, DisplayObjectBorder.BorderStrokeThickness)
             Me.InnerTopLeftCorner.Visibility = Windows.Visibility.Visible
         Else
@@ -326,7 +327,8 @@ Public Class DesignUIBorder
         End If
 
         'Top Right Corner
-        If DisplayObjectBorder.TopBorder = BorderTypeEnum.SingleLine And DisplayObjectBorder.RightBorder = BorderTypeEnum.SingleLine Then
+        If (DisplayObjectBorder.TopBorder = BorderTypeEnum.SingleLine Or DisplayObjectBorder.TopBorder = BorderTypeEnum.DoubleLine) _
+            And (DisplayObjectBorder.RightBorder = BorderTypeEnum.SingleLine Or DisplayObjectBorder.RightBorder = BorderTypeEnum.DoubleLine) Then
             UpdateCorner(InnerTopRightCorner, DisplayObjectBorder.BorderStroke, DisplayObject.Width, -1, DisplayObject.Width + 1, -1, DisplayObject.Width + 1, 1, DisplayObjectBorder.BorderStrokeThickness)
             Me.InnerTopRightCorner.Visibility = Windows.Visibility.Visible
         Else
