@@ -441,16 +441,18 @@ Public Class DesignUICanvas
                             VisualTreeHelper.HitTest(Me, Nothing, AddressOf GetHitTestResult, New PointHitTestParameters(origCursorLocation))
                             If hitResultsList.Count > 0 Then
                                 ' Each match reassigns HitElement, so the last qualifying item in
-                                ' hit-test order wins.
+                                ' hit-test order wins. With none, the rectangle itself stays.
+                                Dim hitRectangle As DependencyObject = HitElement
+                                HitElement = Nothing
                                 For Each hitItem As UIElement In hitResultsList
                                     If TypeOf hitItem Is DesignUIDisplayObject Then
                                         If TypeOf CType(hitItem, DesignUIDisplayObject).DisplayObject Is BasicShape Then
                                             If CType(CType(hitItem, DesignUIDisplayObject).DisplayObject, BasicShape).ShapeType = ReportTypes.ShapeTypeEnum.Rectangle Then
                                                 ' CInt rounds to the nearest integer. A Left or Top
-                                                ' that was never set returns NaN, and CInt rejects
-                                                ' NaN with an OverflowException.
-                                                Dim left As Integer = CInt(Canvas.GetLeft(hitItem))     'Left and Top are Doubles which get unpredettable answers for code line below. Force to Int
-                                                Dim top As Integer = CInt(Canvas.GetTop(hitItem))
+                                                ' that was never set returns NaN, so the item's
+                                                ' position on this canvas is used instead.
+                                                Dim left As Integer = CInt(If(Double.IsNaN(Canvas.GetLeft(hitItem)), hitItem.TranslatePoint(New Point(0, 0), Me).X, Canvas.GetLeft(hitItem)))     'Left and Top are Doubles which get unpredettable answers for code line below. Force to Int
+                                                Dim top As Integer = CInt(If(Double.IsNaN(Canvas.GetTop(hitItem)), hitItem.TranslatePoint(New Point(0, 0), Me).Y, Canvas.GetTop(hitItem)))
                                                 Dim objectRectangle As New Rect(left, top, CType(CType(hitItem, DesignUIDisplayObject).DisplayObject, BasicShape).Width, CType(CType(hitItem, DesignUIDisplayObject).DisplayObject, BasicShape).Height)
                                                 ' Example: a 100 by 50 rectangle at 10,10 becomes 96
                                                 ' by 46 at 12,12. A press within 2 units of the edge
@@ -465,6 +467,7 @@ Public Class DesignUICanvas
                                         End If
                                     End If
                                 Next hitItem
+                                If HitElement Is Nothing Then HitElement = hitRectangle
                             End If
                         End If
                     End If
@@ -866,8 +869,8 @@ Public Class DesignUICanvas
                                     Canvas.SetLeft(selectedUI, Canvas.GetLeft(selectedUI) + (newCursorLocation.X - m_origCursorLocation.X))
                                 End If
                             Else
-                                If Canvas.GetRight(selectedUI) - (newCursorLocation.X - m_origCursorLocation.X) < m_Design.LeftMargin Then
-                                    Canvas.SetRight(selectedUI, m_Design.LeftMargin)
+                                If Canvas.GetRight(selectedUI) - (newCursorLocation.X - m_origCursorLocation.X) < m_Design.RightMargin Then
+                                    Canvas.SetRight(selectedUI, m_Design.RightMargin)
                                 Else
                                     Canvas.SetRight(selectedUI, Canvas.GetRight(selectedUI) - (newCursorLocation.X - m_origCursorLocation.X))
                                 End If
@@ -897,7 +900,7 @@ Public Class DesignUICanvas
                             End If
 
                             If CType(selectedUI, DesignUIDisplayObject).DisplayObject.VerticalAlignment = Windows.VerticalAlignment.Bottom Then
-                                Canvas.SetBottom(selectedUI, Canvas.GetTop(selectedUI) + (newCursorLocation.Y - m_origCursorLocation.Y))
+                                Canvas.SetBottom(selectedUI, Canvas.GetBottom(selectedUI) - (newCursorLocation.Y - m_origCursorLocation.Y))
                             End If
                             If selectedUI.Height + (newCursorLocation.Y - m_origCursorLocation.Y) >= 1 Then
                                 selectedUI.Height += (newCursorLocation.Y - m_origCursorLocation.Y)
@@ -907,7 +910,7 @@ Public Class DesignUICanvas
 
                         Case MouseActionEnum.ResizeByBottomMiddle
                             If CType(selectedUI, DesignUIDisplayObject).DisplayObject.VerticalAlignment = Windows.VerticalAlignment.Bottom Then
-                                Canvas.SetBottom(selectedUI, Canvas.GetTop(selectedUI) + (newCursorLocation.Y - m_origCursorLocation.Y))
+                                Canvas.SetBottom(selectedUI, Canvas.GetBottom(selectedUI) - (newCursorLocation.Y - m_origCursorLocation.Y))
                             End If
                             If selectedUI.Height + (newCursorLocation.Y - m_origCursorLocation.Y) >= 1 Then
                                 selectedUI.Height += (newCursorLocation.Y - m_origCursorLocation.Y)
@@ -926,7 +929,7 @@ Public Class DesignUICanvas
                             End If
 
                             If CType(selectedUI, DesignUIDisplayObject).DisplayObject.VerticalAlignment = Windows.VerticalAlignment.Bottom Then
-                                Canvas.SetBottom(selectedUI, Canvas.GetTop(selectedUI) + (newCursorLocation.Y - m_origCursorLocation.Y))
+                                Canvas.SetBottom(selectedUI, Canvas.GetBottom(selectedUI) - (newCursorLocation.Y - m_origCursorLocation.Y))
                             End If
                             If selectedUI.Height + (newCursorLocation.Y - m_origCursorLocation.Y) >= 1 Then
                                 selectedUI.Height += (newCursorLocation.Y - m_origCursorLocation.Y)
