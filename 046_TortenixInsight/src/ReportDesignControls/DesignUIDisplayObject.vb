@@ -662,9 +662,9 @@ Namespace ReportDesignControls
                                 ' bottom-right. Subtracting one keeps the end point inside the
                                 ' element: 100 by 40 gives (0,0) to (99,39).
                                 .X1 = 0
-                                .X2 = Width - 1
+                                .X2 = Math.Max(Width - 1, 0)
                                 .Y1 = 0
-                                .Y2 = Height - 1
+                                .Y2 = Math.Max(Height - 1, 0)
                             End With
                     End Select
 
