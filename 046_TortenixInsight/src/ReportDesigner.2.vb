@@ -282,6 +282,7 @@ Partial Public Class ReportDesigner
 
                                 Case DisplayObjectTypeEnum.LocalField
                                     wNewDisplayObject = New LocalField(wDisplayObject.Parent, wDisplayObject.Name)
+                                    CType(wDisplayObject, LocalField).CloneField(wNewDisplayObject)
 
                                 Case DisplayObjectTypeEnum.FormulaField
                                     wNewDisplayObject = New FormulaField(wDisplayObject.Parent, wDisplayObject.Name)
@@ -367,6 +368,7 @@ Partial Public Class ReportDesigner
                         ' object.
                         If nBottom > wDesignUISubArea.Height Then
                             wDesignUISubArea.Height = nBottom
+                            wSubArea.Height = nBottom
                             bReload = True
                         End If
                     End If
@@ -1206,7 +1208,7 @@ Partial Public Class ReportDesigner
                 DesignUICanvas.ReportUIReport.Report.PageBorder = Tortenix.Insight.ReportTypes.PageBorderTypeEnum.Fine
                 Call SetModified()
                 Call LoadDesign()
-                Exit Select
+                Return True
 
             Case "PageBorderThin"
                 DesignUICanvas.ReportUIReport.Report.PageBorder = Tortenix.Insight.ReportTypes.PageBorderTypeEnum.Thin
@@ -1218,7 +1220,7 @@ Partial Public Class ReportDesigner
                 DesignUICanvas.ReportUIReport.Report.PageBorder = Tortenix.Insight.ReportTypes.PageBorderTypeEnum.Medium
                 Call SetModified()
                 Call LoadDesign()
-                Exit Select
+                Return True
             Case "PageBorderThick"
                 DesignUICanvas.ReportUIReport.Report.PageBorder = Tortenix.Insight.ReportTypes.PageBorderTypeEnum.Thick
                 Call SetModified()
@@ -1574,7 +1576,7 @@ Partial Public Class ReportDesigner
                     wSubReport.Footer.SubAreas.Add(New SubArea(wSubReport.Footer))
 
                     wSubReport.Header.Visible = New BooleanFormula(wSubReport.Header, "Visible", False)
-                    wSubReport.Footer.Visible = New BooleanFormula(wSubReport.Header, "Visible", False)
+                    wSubReport.Footer.Visible = New BooleanFormula(wSubReport.Footer, "Visible", False)
 
                     Dim wDetail As New Detail(wSubReport)
                     With wDetail
@@ -1737,7 +1739,7 @@ Partial Public Class ReportDesigner
 
                                                             If wDesignUIDisplayObject2.DisplayObject.Height > 1 Then
                                                                 'Vertical Line 
-                                                                Dim wTopTouch As Integer = CInt(Canvas.GetTop(wSubReportObject2) + wDesignUIDisplayObject2.DisplayObject.Height)
+                                                                Dim wTopTouch As Integer = CInt(Canvas.GetTop(wSubReportObject2))
                                                                 Dim wBottomTouch As Integer = CInt(Canvas.GetTop(wSubReportObject2) + wDesignUIDisplayObject2.DisplayObject.Height)
 
                                                                 ' Math.Abs below 5 allows a gap of up to 4 pixels.
@@ -1745,7 +1747,7 @@ Partial Public Class ReportDesigner
                                                                 ' at 197 add 3 to the shape's height.
                                                                 If Math.Abs(wLeft - wTopTouch) < 5 Then
                                                                     wDesignUIDisplayObject2.DisplayObject.VertOffset += CShort(wLeft - wTopTouch)
-                                                                    wDesignUIDisplayObject2.DisplayObject.Height += CShort(wLeft - wTopTouch)
+                                                                    wDesignUIDisplayObject2.DisplayObject.Height -= CShort(wLeft - wTopTouch)
                                                                     SetModified()
                                                                 ElseIf Math.Abs(wLeft - wBottomTouch) < 5 Then
                                                                     wDesignUIDisplayObject2.DisplayObject.Height += CShort(wLeft - wBottomTouch)
@@ -1768,7 +1770,7 @@ Partial Public Class ReportDesigner
                 ' height change made above.
                 Call SetModified()
                 Call LoadDesign()
-                Exit Select
+                Return True
 
             Case Else
                 ' A page size tool key starts with "PageSize" and is stored whole as PageSizeName.
