@@ -285,7 +285,7 @@ Partial Public Class ReportDesigner
             If TypeOf (element) Is DesignUIDisplayObject Then
                 displayobject = DirectCast(element, DesignUIDisplayObject)
                 Dim iBandTop As Short = System.Windows.Controls.Canvas.GetTop(displayobject.OwnerCanvas)
-                If iBandTop + displayobject.DisplayObject.VertOffset + NudgeAmount() < Me.DesignUICanvas.Design.UseableHeight Then
+                If displayobject.DisplayObject.VertOffset >= NudgeAmount() Then
                     displayobject.DisplayObject.VertOffset -= NudgeAmount()
                     If displayobject.DisplayObject.VerticalAlignment = Windows.VerticalAlignment.Top Then
                         System.Windows.Controls.Canvas.SetTop(displayobject, iBandTop + displayobject.DisplayObject.VertOffset)
@@ -320,7 +320,7 @@ Partial Public Class ReportDesigner
         'Uses the same method as when a report is selected from the Open Report dialog.
         Dim serialiser As New ReportSerialiser()
         If Me.Design.isTemplate() Then
-            Me.DesignUICanvas.Design.asReport().Clear()
+            Me.DesignUICanvas.Design.Clear()
         Else
             'need to find the relevant undo image lists to store the available images in at this point in time
             Dim AvailableImagesDictionary As Dictionary(Of String, ReportImage) = Nothing
