@@ -468,10 +468,12 @@ Partial Public Class ReportDesigner
             TextField = CType(DisplayObject.Field, TextField)
             TextField.DataValue = DesignUICanvas.UIEditText.Text
 
-            ' Any "{" in the text marks the field as holding embedded data fields. The flag is
-            ' only ever raised here; text without a brace leaves its earlier value in place.
+            ' Any "{" in the text marks the field as holding embedded data fields. Text without a
+            ' brace clears the flag.
             If DesignUICanvas.UIEditText.Text.IndexOf("{") >= 0 Then
                 TextField.EmbeddedDataFields = True
+            Else
+                TextField.EmbeddedDataFields = False
             End If
             ' Attributes are reapplied after both the text block and the model value hold the new
             ' text.
