@@ -261,9 +261,8 @@ Partial Public Class ReportDesigner
         'Update Images 
         Select Case e.Item.Group.Key
             Case "Images"
-                ' This assumes the item last clicked, held in curToolBarItem, is the one that was
-                ' edited; e.Item is not used.
-                Me.DesignUICanvas.Design.PrimaryReport.AvailableImages(Me.curToolBarItem.Key).ImageName = Me.curToolBarItem.Text
+                ' The edited item, e.Item, supplies both the image key and the new name.
+                Me.DesignUICanvas.Design.PrimaryReport.AvailableImages(e.Item.Key).ImageName = e.Item.Text
             Case Else
         End Select
 
@@ -499,7 +498,7 @@ Partial Public Class ReportDesigner
             Dim CurrentBand As New DesignUIBand(Me.DesignUICanvas, OwnerCanvas, Band.ChildBands(0))
             Canvas.SetLeft(CurrentBand, Design.LeftMargin + Me.DesignUICanvas.PageXOffset)
             Canvas.SetTop(CurrentBand, vPagePosition)
-            Dim ChildParentNode As Infragistics.Win.UltraWinTree.UltraTreeNode = Me.UiElementExplorer.AddNode(Design.ChildBands(0), ParentNode, "Band")
+            Dim ChildParentNode As Infragistics.Win.UltraWinTree.UltraTreeNode = Me.UiElementExplorer.AddNode(Band.ChildBands(0), ParentNode, "Band")
             ' The recursive call returns the child's height, not an absolute position, so it is
             ' added to vPagePosition. The child's map top is its offset from this band's start.
             vPagePosition += ProcessBands(vPagePosition, CurrentBand, duim, CShort(vPagePosition - startingPos), ChildParentNode, Indent + 1, Band.ChildBands(0))
@@ -521,7 +520,7 @@ Partial Public Class ReportDesigner
         Canvas.SetLeft(duisf, Design.LeftMargin + Me.DesignUICanvas.PageXOffset)
         Canvas.SetTop(duisf, vPagePosition)
         vPagePosition += CShort(duisf.Height)
-        OwnerCanvas.Height = CInt(CBool(vPagePosition = startingPos))
+        OwnerCanvas.Height = CShort(vPagePosition - startingPos)
         ' The map receives the band's full height along with its header and footer areas so it can
         ' span them.
         duim.UpdateSubSections(CShort(vPagePosition - startingPos), duis, duisf)
