@@ -143,7 +143,7 @@ Partial Public Class ReportDesigner
                     End If
 
                     If SubArea.TemplateElement Then
-                        UiDisplayObject.TemplateLocked = False
+                        UiDisplayObject.TemplateLocked = True
                     Else
                         Dim FieldNode = UiElementExplorer.AddNode(tmpShape, SubAreaNode, "Shape")
                     End If
@@ -632,9 +632,9 @@ Partial Public Class ReportDesigner
                         ' When the stretched height would fall below 1, currTop is pulled up so
                         ' the height comes out as exactly 1. Only this local value moves, and the
                         ' shape's Canvas.Top stays where it was. Example: BottomTop 200, currTop
-                        ' 250, BottomVertOffset 10 gives -40, so currTop becomes 189 and the
+                        ' 250, BottomVertOffset 10 gives -40, so currTop becomes 209 and the
                         ' height becomes 1.
-                        If BottomTop - currTop + CType(tmpDisplayObject, BasicShape).BottomVertOffset < 1 Then currTop = BottomTop - CType(tmpDisplayObject, BasicShape).BottomVertOffset - 1
+                        If BottomTop - currTop + CType(tmpDisplayObject, BasicShape).BottomVertOffset < 1 Then currTop = BottomTop + CType(tmpDisplayObject, BasicShape).BottomVertOffset - 1
                         ' Stretches the shape so its bottom lands BottomVertOffset below the top
                         ' of the bottom sub area. Example: BottomTop 300, currTop 250,
                         ' BottomVertOffset 20 gives a height of 70.
