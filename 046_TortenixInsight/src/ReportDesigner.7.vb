@@ -113,7 +113,7 @@ Partial Public Class ReportDesigner
                 End If
                 ' In a template the top is not advanced, so the report footer is placed at the
                 ' same top as the detail area.
-                If Me.Design.isTemplate = False Then
+                If Me.Design.isTemplate = False AndAlso Me.Design.Details.Count <> 0 Then
                     TopOfCurrentArea = CShort(TopOfCurrentArea + Me.Design.Details(0).Height)
                 End If
             End If
@@ -196,6 +196,9 @@ Partial Public Class ReportDesigner
         ' new one at index 3 and leaves UndoPosition at 4, equal to the list count.
         If Me.UndoPosition < Me.UndoList.Count Then
             Me.UndoList.RemoveRange(Me.UndoPosition, Me.UndoList.Count - Me.UndoPosition)
+            For Each k As Integer In New List(Of Integer)(Me.UndoImageList.Keys)
+                If k > Me.UndoPosition Then Me.UndoImageList.Remove(k)
+            Next
         End If
         Me.UndoList.Add(RptSerialiser.SaveDesignAsString(Me.Design, False))
         Me.UndoPosition += 1

@@ -57,7 +57,7 @@ Partial Public Class ReportDesigner
 
 
 #Region "Undo/Redo system"
-    Private Property UndoImageList As New Dictionary(Of Integer, Dictionary(Of String, ReportImage))
+    Private Property UndoImageList As New SortedDictionary(Of Integer, Dictionary(Of String, ReportImage))
     Friend Property UndoList As New List(Of String)
     Friend Property UndoPosition As Integer
 #End Region
