@@ -152,7 +152,7 @@ Partial Public Class ReportDocument
         PageNoField.Format = "Page # of #"
         PageNoField.HorizontalAlignment = HorizontalAlignment.Right
         PageNoField.HorizOffset = Design.RightMargin
-        CurrentDate.EvaluateDuring = ReportTypes.ReportStageEnum.WriteReport
+        PageNoField.EvaluateDuring = ReportTypes.ReportStageEnum.WriteReport
         Design.PageFooter.SubAreas(0).DisplayObjects.Add(PageNoField)
         Design.PageFooter.SubAreas(0).Height = 30
 
@@ -225,24 +225,27 @@ Partial Public Class ReportDocument
         xmlRS.IgnoreComments = True
 
         Dim fs As New IO.FileStream(FileName, FileMode.Open, FileAccess.Read)
-        Dim reader As XmlReader = XmlReader.Create(fs, xmlRS)
-        reader.MoveToContent()
+        Try
+            Dim reader As XmlReader = XmlReader.Create(fs, xmlRS)
+            reader.MoveToContent()
 
-        If reader.Name.ToLower = "report" Then
-            Dim rs As New ReportSerialiser
-            m_DesignReport = New InsightReport
-            m_DesignReport.asReport.Source = Path.GetDirectoryName(FileName)
-            rs.ReadReportAttributes(reader, m_DesignReport)
-        ElseIf reader.Name.ToLower = "template" Then
-            Dim ts As New ReportSerialiser
-            m_DesignReport = New InsightReportTemplate
-            ts.ReadReportAttributes(reader, m_DesignReport)
-        Else
-            Throw New Exception("The file does not contain a report definition")
-        End If
+            If reader.Name.ToLower = "report" Then
+                Dim rs As New ReportSerialiser
+                m_DesignReport = New InsightReport
+                m_DesignReport.asReport.Source = Path.GetDirectoryName(FileName)
+                rs.ReadReportAttributes(reader, m_DesignReport)
+            ElseIf reader.Name.ToLower = "template" Then
+                Dim ts As New ReportSerialiser
+                m_DesignReport = New InsightReportTemplate
+                ts.ReadReportAttributes(reader, m_DesignReport)
+            Else
+                Throw New Exception("The file does not contain a report definition")
+            End If
 
-        reader.Close()
-        fs.Close()
+            reader.Close()
+        Finally
+            fs.Close()
+        End Try
 
         ' Listeners get the freshly read design at the OpenDesign stage.
         RaiseEvent ProcessReportObject(Me, New ProcessReportObject_EventArgs(m_DesignReport, m_DesignReport, ProcessReportObject_EventArgs.ProcessReportObjectStageEnum.OpenDesign))
@@ -271,7 +274,7 @@ Partial Public Class ReportDocument
             rs.ReadReportAttributes(reader, m_DesignReport)
         ElseIf reader.Name.ToLower = "template" Then
             Dim ts As New ReportSerialiser
-            m_DesignReport = New InsightReport
+            m_DesignReport = New InsightReportTemplate
             ts.ReadReportAttributes(reader, m_DesignReport)
         Else
             Throw New Exception("The Stream does not contain a report definition")
@@ -1341,6 +1344,7 @@ Partial Public Class ReportDocument
             End If
 
             CurrentSegment = CurrentSegment.Parent
+            CurrentLevel -= 1
         End While
 
         'Get first level page header to take into account top level shapes in header 
@@ -1803,7 +1807,7 @@ Partial Public Class ReportDocument
                                                 Rectangle.Fill = BasicShapeClass.Background
                                                 Rectangle.Stroke = BasicShapeClass.Foreground
                                                 Rectangle.StrokeThickness = 1
-                                                Rectangle.Top = CType(Design.TopMargin + vPagePosition + BasicShapeClass.VertOffset, Int16)
+                                                Rectangle.Top = CType(Design.TopMargin + vPagePosition + SubAreaOffset + BasicShapeClass.VertOffset, Int16)
 
                                                 If BasicShapeClass.HorizontalAlignment = HorizontalAlignment.Left Then
                                                     Rectangle.Left = hPagePosition + Design.LeftMargin + BasicShapeClass.HorizOffset
@@ -2451,7 +2455,7 @@ Partial Public Class ReportDocument
                     Case Is = "__currentdate"
                         ReturnValue = Format(Now.Date, "Medium Date")
                     Case Is = "__currentdatetime"
-                        ReturnValue = Format(Now.Date, "dd-MMM-yy hh:mm")
+                        ReturnValue = Format(Now, "dd-MMM-yy hh:mm")
                     Case Else
                         If Not drReportLine Is Nothing Then
                             Try
@@ -2616,7 +2620,7 @@ Partial Public Class ReportDocument
                                     ' Date used in EvaluateField.
                                     ReplacementData = Format(Now.Date, "dd-MMM-yy")
                                 Case Is = "__currentdatetime"
-                                    ReplacementData = Format(Now.Date, "dd-MMM-yy hh:mm")
+                                    ReplacementData = Format(Now, "dd-MMM-yy hh:mm")
                                 Case Else
                                     'Get the report object DisplayShape
                                     Dim DisplayObject = ReportShared.FindDisplayObject(Design, EmbeddedFieldName)
@@ -2752,9 +2756,9 @@ Partial Public Class ReportDocument
                         Case ReportTypes.FieldSummaryTypeEnum.Sum, ReportTypes.FieldSummaryTypeEnum.Ave, ReportTypes.FieldSummaryTypeEnum.Min, ReportTypes.FieldSummaryTypeEnum.Max
                             Select Case DisplayObject.DisplayObjectType
                                 Case ReportTypes.DisplayObjectTypeEnum.DataField
-                                    If IsNumeric(EvaluateField(DisplayObject, Segment.Footer.DataRow, False)) Then SummarySoFar += CDbl(EvaluateField(DisplayObject, Segment.Header.DataRow, False))
+                                    If IsNumeric(EvaluateField(DisplayObject, Segment.Footer.DataRow, False)) Then SummarySoFar += CDbl(EvaluateField(DisplayObject, Segment.Footer.DataRow, False))
                                 Case ReportTypes.DisplayObjectTypeEnum.LocalField
-                                    If IsNumeric(EvaluateField(DisplayObject, Segment.Footer.DataRow, False)) Then SummarySoFar += CDbl(EvaluateField(DisplayObject, Segment.Header.DataRow, False))
+                                    If IsNumeric(EvaluateField(DisplayObject, Segment.Footer.DataRow, False)) Then SummarySoFar += CDbl(EvaluateField(DisplayObject, Segment.Footer.DataRow, False))
                                 Case ReportTypes.DisplayObjectTypeEnum.SummaryField, ReportTypes.DisplayObjectTypeEnum.FormulaField
                                     SummarySoFar += CDbl(EvaluateField(DisplayObject, Segment.Footer.DataRow, False))
                                 Case ReportTypes.DisplayObjectTypeEnum.SubReport
