@@ -108,7 +108,7 @@ Public MustInherit Class ReportElement
                         ' gives base "Total" and a starting suffix of 4, which the scan below can
                         ' raise further.
                         Dim objectSuffix As Integer = 0
-                        Do While ObjectNameExists(Value)
+                        Do While m_Name.ToLower <> Value.ToLower AndAlso ObjectNameExists(Value)
                             Dim s1 As String = Value
                             Dim S2 As Int16 = s1.LastIndexOf("_")
                             If S2 > -1 Then
