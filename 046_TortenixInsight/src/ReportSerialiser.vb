@@ -786,8 +786,8 @@ Friend Class ReportSerialiser
         writer.WriteAttributeString("ReportElementType", Formula.ReportElement.GetType.ToString)
         If Formula.DataType Is GetType(Boolean) Then
             writer.WriteAttributeString("Default", Formula.DefaultValue.ToString)
-            writer.WriteCData(Formula.FormulaText)
         End If
+        writer.WriteCData(Formula.FormulaText)
 
         writer.WriteEndElement()
     End Sub
@@ -1040,9 +1040,10 @@ Friend Class ReportSerialiser
             xmlReadSettings.IgnoreWhitespace = True
             xmlReadSettings.IgnoreComments = True
 
+            Dim txtStream As FileStream = Nothing
             Try
 
-                Dim txtStream = New FileStream(TemplateFile, FileMode.Open, FileAccess.Read)
+                txtStream = New FileStream(TemplateFile, FileMode.Open, FileAccess.Read)
                 Dim ReportReader As XmlReader
                 ReportReader = Xml.XmlReader.Create(txtStream, xmlReadSettings)
 
@@ -1064,6 +1065,7 @@ Friend Class ReportSerialiser
 
                 Return InsightTemplate
             Catch ex As Exception
+                If txtStream IsNot Nothing Then txtStream.Close()
                 CoreV4.CoreFunctions.ShowErrorMessage("The associated template definition " & TemplateFile & " could not be read " & ex.Message, "Open Template")
                 Return Nothing
             End Try
@@ -1908,6 +1910,8 @@ Friend Class ReportSerialiser
                     Select Case Reader.Name.ToLower
                         Case "text"
                             CheckBox.Text = Reader.Value
+                        Case "checked"
+                            CheckBox.Checked = Reader.Value
                     End Select
                 Loop
                 Return CheckBox
@@ -2373,9 +2377,12 @@ Friend Class ReportSerialiser
             End Select
         Loop
         ' Steps into the element's content. For a formula saved as CDATA, this is the text
-        ' node whose Value is the formula.
-        Reader.Read()
-        Formula = Reader.Value
+        ' node whose Value is the formula. An empty element (older files) has no text.
+        Reader.MoveToElement()
+        If Not Reader.IsEmptyElement Then
+            Reader.Read()
+            Formula = Reader.Value
+        End If
         Dim MatchedFieldDefinition As Boolean = False
 
         If InsightReportDesign.isReport Then
