@@ -145,7 +145,9 @@ Module ReportShared
 				End If
 			Loop
 		Else
-			Return Design.Details(0)
+			If Design.Details.Count <> 0 AndAlso Design.Details(0).Name = AreaName Then
+				Return Design.Details(0)
+			End If
 		End If
 		Return Nothing
 	End Function
