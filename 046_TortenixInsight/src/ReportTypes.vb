@@ -26,13 +26,17 @@ Public Class PropertyEditorImage
         Next
         ListBox.DisplayMember = "ImageName"
         ListBox.ValueMember = "ImageKey"
-        ' At least one image must be available; with an empty list, setting index 0 throws.
-        ListBox.SelectedIndex = 0
+        ' The current image is preselected; with no match or an empty list nothing is selected.
+        ListBox.SelectedIndex = -1
+        For i As Integer = 0 To ListBox.Items.Count - 1
+            If CType(ListBox.Items(i), ImageList).ImageKey = CStr(CurrentValue) Then ListBox.SelectedIndex = i
+        Next
         ListBox.Height = ListBox.PreferredHeight
         Return ListBox
     End Function
     Protected Overrides Function GetEditedValue(ByVal EditControl As System.Windows.Forms.Control, ByVal PropertyName As String, ByVal OldValue As Object) As Object
         ' The property receives the image key, not the display text.
+        If ListBox.SelectedItem Is Nothing Then Return OldValue
         Return CType(ListBox.SelectedItem, ImageList).ImageKey
     End Function
 
@@ -55,6 +59,7 @@ Public Class PropertyEditorPropertyFormula
         ListBox.Items.Add("")
         ListBox.Items.Add("Formula")
         CurPropertyFormula = CurrentValue
+        Me.NewFormula = CurPropertyFormula.FormulaText
         ' "Formula" is preselected whenever the current value has non-empty text.
         If CurPropertyFormula.ToString = "" Then
             ListBox.SelectedIndex = 0
@@ -67,8 +72,8 @@ Public Class PropertyEditorPropertyFormula
     End Function
 
     Protected Overrides Function GetEditedValue(ByVal EditControl As System.Windows.Forms.Control, ByVal PropertyName As String, ByVal OldValue As Object) As Object
-        ' The blank entry gives a formula with no text. Otherwise the text captured by the
-        ' last ListBox_Click is used.
+        ' The blank entry gives a formula with no text. Otherwise the current text, or the text
+        ' captured by ListBox_Click, is used.
         If ListBox.SelectedIndex = 0 Then
             Return New PropertyFormula(OldValue.ReportElement, OldValue.PropertyName, "")
         Else
@@ -79,7 +84,7 @@ Public Class PropertyEditorPropertyFormula
 
     Private Sub ListBox_Click(sender As Object, e As EventArgs) Handles ListBox.Click
         MyBase.CloseDropDownWindow()
-        ' The drop-down closes before the editor opens. NewFormula is assigned only here.
+        ' The drop-down closes before the editor opens. NewFormula takes the edited text here.
         If ListBox.SelectedIndex = 1 Then
             Dim frm As New frmFormulaEditor
             frm.Display(CurPropertyFormula.ReportElement.Name, CurPropertyFormula.PropertyName, GetType(Boolean), CurPropertyFormula.FormulaText, Datasource, ReportBase)
