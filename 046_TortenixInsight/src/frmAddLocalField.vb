@@ -71,6 +71,7 @@ Public Class frmAddLocalField
 
     Private Sub btnOK_Click(sender As System.Object, e As System.EventArgs) Handles btnOK.Click
         If ReportShared.ValidVariableName("Variable", txtVariableName.Text) Then
+            m_FormulaText = txtDataValue.Text
             Me.Close()
 
         End If
