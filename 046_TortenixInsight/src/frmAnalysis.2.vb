@@ -253,9 +253,9 @@ Public Function DisplayReport(DataSource As DataSet,
 		AddHandler CurrentDataCollection.MouseClicked, AddressOf Workspace_MouseClicked
 
 		AnalysisDocument = CurrentDataCollection.AttachDocument(myReportDocument)
-		AnalysisDocument.Display()
 
 		If AnalysisDocument IsNot Nothing Then
+			AnalysisDocument.Display()
 			SetReportMenuTools()
 			' The navigation pane is shown only when the document has individual sections.
 			If AnalysisDocument.IndividualSections Then
