@@ -224,6 +224,7 @@ Partial Public Class frmAnalysis
                 ' Only band 0 is cleared. Sort and group-by columns in child bands stay.
                 DataGrid.dgAnalysis.DisplayLayout.Bands.Item(0).SortedColumns.Clear()
 
+                Return True
             Case "ResetDataset"
                 'Get the current workspace
                 Dim Workspace As AnalysisWorkspace = CType(Me.tcAnalysis.SelectedTab.TabPage.Controls.Item(0), AnalysisWorkspace)
@@ -233,6 +234,8 @@ Partial Public Class frmAnalysis
                 DataGrid.dgAnalysis.DisplayLayout.Bands.Item(0).SortedColumns.Clear()
                 DataGrid.dgAnalysis.DisplayLayout.Bands.Item(0).Summaries.Clear()
                 DataGrid.dgAnalysis.DisplayLayout.Bands.Item(0).ColumnFilters.ClearAllFilters()
+
+                Return True
             Case "Filter"
                 'Get the current workspace
                 Dim Workspace As AnalysisWorkspace = CType(Me.tcAnalysis.SelectedTab.TabPage.Controls.Item(0), AnalysisWorkspace)
