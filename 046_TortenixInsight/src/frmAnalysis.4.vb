@@ -24,6 +24,14 @@ Partial Public Class frmAnalysis
                 Dim Analysis As AnalysisDataCollection = Workspace.tcWorkspace.SelectedTab.TabPage.Controls.Item(0)
                 ' The form's handlers are attached before DefineReport, so events raised while the
                 ' definition is built and displayed already reach this form.
+                RemoveHandler Analysis.DefinitionDesignModified, AddressOf AnalysisDataCollection_DefinitionDesignModified
+                RemoveHandler Analysis.DefinitionDesignSelectedObjectsChanged, AddressOf AnalysisDataCollection_DefinitionDesignSelectedObjectsChanged
+                RemoveHandler Analysis.DefinitionDesignFieldExplorerSelected, AddressOf AnalysisDataCollection_DefinitionDesignUIToolBoxItemSelected
+                RemoveHandler Analysis.DataRead, AddressOf AnalysisDataCollection_DataRead
+                RemoveHandler Analysis.PrintProgress, AddressOf AnalysisDataCollection_PrintProgress
+                RemoveHandler Analysis.CurrentPageChanged, AddressOf AnalysisDataCollection_CurrentPageChanged
+                RemoveHandler Analysis.DefinitionDesignUIElementMouseOver, AddressOf AnalysisDataCollection_DefinitionDesignUIElementMouseOver
+                RemoveHandler Analysis.MouseClicked, AddressOf Workspace_MouseClicked
                 AddHandler Analysis.DefinitionDesignModified, AddressOf AnalysisDataCollection_DefinitionDesignModified
                 AddHandler Analysis.DefinitionDesignSelectedObjectsChanged, AddressOf AnalysisDataCollection_DefinitionDesignSelectedObjectsChanged
                 AddHandler Analysis.DefinitionDesignFieldExplorerSelected, AddressOf AnalysisDataCollection_DefinitionDesignUIToolBoxItemSelected
@@ -67,6 +75,14 @@ Partial Public Class frmAnalysis
                 If Analysis.dgAnalysis.DataSource Is Nothing Then
                     MessageBox.Show("Please wait for your selected data to be read before selecting this option", "Produce Letters")
                 Else
+                    RemoveHandler Analysis.DefinitionDesignModified, AddressOf AnalysisDataCollection_DefinitionDesignModified
+                    RemoveHandler Analysis.DefinitionDesignSelectedObjectsChanged, AddressOf AnalysisDataCollection_DefinitionDesignSelectedObjectsChanged
+                    RemoveHandler Analysis.DefinitionDesignFieldExplorerSelected, AddressOf AnalysisDataCollection_DefinitionDesignUIToolBoxItemSelected
+                    RemoveHandler Analysis.DataRead, AddressOf AnalysisDataCollection_DataRead
+                    RemoveHandler Analysis.PrintProgress, AddressOf AnalysisDataCollection_PrintProgress
+                    RemoveHandler Analysis.CurrentPageChanged, AddressOf AnalysisDataCollection_CurrentPageChanged
+                    RemoveHandler Analysis.DefinitionDesignUIElementMouseOver, AddressOf AnalysisDataCollection_DefinitionDesignUIElementMouseOver
+                    RemoveHandler Analysis.MouseClicked, AddressOf Workspace_MouseClicked
                     AddHandler Analysis.DefinitionDesignModified, AddressOf AnalysisDataCollection_DefinitionDesignModified
                     AddHandler Analysis.DefinitionDesignSelectedObjectsChanged, AddressOf AnalysisDataCollection_DefinitionDesignSelectedObjectsChanged
                     AddHandler Analysis.DefinitionDesignFieldExplorerSelected, AddressOf AnalysisDataCollection_DefinitionDesignUIToolBoxItemSelected
@@ -207,8 +223,8 @@ ExitChoose:
                 AddHandler Analysis.CurrentPageChanged, AddressOf AnalysisDataCollection_CurrentPageChanged
                 AddHandler Analysis.MouseClicked, AddressOf Workspace_MouseClicked
                 Dim DefDoc As AnalysisDocument = Analysis.AttachDocument(FNDocument)
-                DefDoc.Display()
                 If DefDoc IsNot Nothing Then
+                    DefDoc.Display()
                     SetReportMenuTools()
                     If DefDoc.IndividualSections Then
                         DefDoc.ShowNavigation = True
@@ -359,8 +375,8 @@ ConnectionFound:
                 AddHandler Analysis.CurrentPageChanged, AddressOf AnalysisDataCollection_CurrentPageChanged
                 AddHandler Analysis.MouseClicked, AddressOf Workspace_MouseClicked
                 Dim DefDoc As AnalysisDocument = Analysis.AttachDocument(FNDocument)
-                DefDoc.Display()
                 If DefDoc IsNot Nothing Then
+                    DefDoc.Display()
                     SetReportMenuTools()
                     If DefDoc.IndividualSections Then
                         DefDoc.ShowNavigation = True
