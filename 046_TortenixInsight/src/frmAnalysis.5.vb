@@ -165,12 +165,13 @@ Partial Public Class frmAnalysis
                 Dim oAD As AnalysisDocument
                 oAD = Me.GetCurrentAnalysisDocument
                 oAD.EmailSection()
-                Exit Select
+                Return True
 
             Case "EmailAllSections"
                 Dim oAD As AnalysisDocument
                 oAD = Me.GetCurrentAnalysisDocument
                 oAD.EmailAllSections()
+                Return True
 
 
             Case Else
