@@ -192,6 +192,10 @@ Partial Public Class frmAnalysis
                                     Me.tcAnalysis.Tabs(0).Selected = True
                                 End If
 
+                                If Me.tcAnalysis.Tabs.Count < 2 Then
+                                    Me.tcAnalysis.Style = UltraTabControlStyle.Wizard
+                                End If
+
                             Else
                                 _WorkSpace.tcWorkspace.Tabs(0).Selected = True
                             End If
