@@ -136,6 +136,14 @@ Partial Class frmAnalysis
 
                         Next
                     Else
+                        Dim oTemplate As AnalysisTemplate = oTab.TabPage.Controls(0)
+                        Dim oDocument As AnalysisDocument = oTemplate.Controls(0)
+                        If oDocument.ModifiedDesign Then
+                            If oDocument.SaveDefinition = Windows.Forms.DialogResult.Cancel Then
+                                e.Cancel = True
+                                Exit Sub
+                            End If
+                        End If
                     End If
                 Next iIndex
 
@@ -255,31 +263,32 @@ Partial Class frmAnalysis
             oSetting.IgnoreWhitespace = True
             oSetting.IgnoreComments = True
 
-            Dim oXMLReader As XmlReader = XmlReader.Create(sFilename, oSetting)
-            oXMLReader.MoveToContent()
+            Using oXMLReader As XmlReader = XmlReader.Create(sFilename, oSetting)
+                oXMLReader.MoveToContent()
 
-            ' The root element name is compared case-insensitively.
-            If oXMLReader.Name.ToLower = "connections" Then
+                ' The root element name is compared case-insensitively.
+                If oXMLReader.Name.ToLower = "connections" Then
 
-                'Run through the root elements
-                While oXMLReader.Read
-                    Dim bFound As Boolean = False
-                    'Check element is a start tag
-                    While Not bFound And Not oXMLReader.EOF
-                        If oXMLReader.IsStartElement Then
-                            AnalysisBase.Connections.Add(New Tortenix.Connector.Connection(oXMLReader))
-                            bFound = True
-                        Else
-                            bFound = True
-                        End If
+                    'Run through the root elements
+                    While oXMLReader.Read
+                        Dim bFound As Boolean = False
+                        'Check element is a start tag
+                        While Not bFound And Not oXMLReader.EOF
+                            If oXMLReader.IsStartElement Then
+                                AnalysisBase.Connections.Add(New Tortenix.Connector.Connection(oXMLReader))
+                                bFound = True
+                            Else
+                                bFound = True
+                            End If
+                        End While
                     End While
-                End While
 
 
-            Else
-                ' This is caught just below, so the caller never sees it.
-                Throw New System.Exception("The file does not contain connection info")
-            End If
+                Else
+                    ' This is caught just below, so the caller never sees it.
+                    Throw New System.Exception("The file does not contain connection info")
+                End If
+            End Using
 
         Catch Ex As Exception
 
