@@ -198,18 +198,26 @@ Partial Public Class frmAnalysis
                 ' Errors are shown rather than thrown, so the ribbon may be left partly updated.
                 MsgBox(ex.Message & " while setting menu options")
             End Try
+            SettingMenu = False
         End If
-        SettingMenu = False
     End Sub
 
     ''' <summary>
-    ''' Enter/Return commits the text directly. The duplicate-name check is done in txtRename_Leave.
+    ''' Enter/Return commits the text after the same duplicate-name check as txtRename_Leave.
     ''' </summary>
     Private Sub txtRename_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtRename.KeyUp
         If e.KeyCode = Windows.Forms.Keys.Enter Or e.KeyCode = Windows.Forms.Keys.Return Then
             ' The editor's Tag must hold the tab being renamed before the editor is shown. The
             ' late-bound sender.tag needs Option Strict Off.
             Dim tab As UltraWinTabControl.UltraTab = sender.tag
+            Dim Tabs As UltraWinTabControl.UltraTabsCollection.TabEnumerator = tab.TabControl.Tabs.GetEnumerator
+            While Tabs.MoveNext
+                If Tabs.Current IsNot tab AndAlso Tabs.Current.Text.ToLower = Me.txtRename.Text.ToLower Then
+                    CoreFunctions.ShowErrorMessage("Dataset names must be unique", "Rename Dataset")
+                    Me.txtRename.Text = tab.Tag
+                    Exit Sub
+                End If
+            End While
             tab.Text = Me.txtRename.Text
             Me.txtRename.Visible = False
             ' A chart only gets the tab caption. A document also gets DocumentName and is marked
@@ -378,9 +386,9 @@ Partial Public Class frmAnalysis
         AddHandler DataCollection.CurrentPageChanged, AddressOf AnalysisDataCollection_CurrentPageChanged
         AddHandler DataCollection.MouseClicked, AddressOf Workspace_MouseClicked
         Dim Form As AnalysisDocument = DataCollection.AttachDocument(ReportDocument)
-        Form.RefreshRequired = True
         If Form Is Nothing Then
         Else
+            Form.RefreshRequired = True
             SetReportMenuTools()
             ' The navigation frame starts shown only for documents printed as individual sections.
             If Form.IndividualSections Then
