@@ -113,6 +113,9 @@ Partial Public Class frmAnalysis
                         Definition.LabelDesign.Connection = Nothing
                         If AnalysisBase.StandAloneMode = False Then Exit Sub
                     End If
+
+                Case Else
+                    Exit Sub
             End Select
         End While
 
@@ -136,8 +139,8 @@ Partial Public Class frmAnalysis
         AddHandler ADC.MouseClicked, AddressOf Workspace_MouseClicked
 
         Dim rsp As AnalysisDocument = ADC.AttachDocument(Definition)
-        rsp.RefreshRequired = True
         If rsp IsNot Nothing Then
+            rsp.RefreshRequired = True
             SetReportMenuTools()
             rsp.ShowNavigation = False
         End If
@@ -236,7 +239,7 @@ Partial Public Class frmAnalysis
             Return NewWorkspace
         Catch ex As Exception
             tcAnalysis.Tabs.Remove(newTab) : newTab.Dispose()
-            CoreFunctions.ShowErrorMessage(ex.Message & " - " & ex.InnerException.Message, "Read data")
+            CoreFunctions.ShowErrorMessage(ex.Message & " - " & If(ex.InnerException Is Nothing, "", ex.InnerException.Message), "Read data")
             Return Nothing
         Finally
             tcAnalysis.ResumeLayout()
@@ -274,7 +277,7 @@ Partial Public Class frmAnalysis
             Return NewWorkspace
         Catch ex As Exception
             tcAnalysis.Tabs.Remove(newTab) : newTab.Dispose()
-            CoreFunctions.ShowErrorMessage("Cannot open Datasource - " & ex.Message & " - " & ex.InnerException.Message, "Read data")
+            CoreFunctions.ShowErrorMessage("Cannot open Datasource - " & ex.Message & " - " & If(ex.InnerException Is Nothing, "", ex.InnerException.Message), "Read data")
             Return Nothing
         Finally
             tcAnalysis.ResumeLayout()
@@ -317,7 +320,7 @@ Partial Public Class frmAnalysis
             Return NewWorkspace
         Catch ex As Exception
             tcAnalysis.Tabs.Remove(newTab) : newTab.Dispose()
-            CoreFunctions.ShowErrorMessage("Cannot open Datasource - " & ex.Message & " - " & ex.InnerException.Message, "Read data")
+            CoreFunctions.ShowErrorMessage("Cannot open Datasource - " & ex.Message & " - " & If(ex.InnerException Is Nothing, "", ex.InnerException.Message), "Read data")
             Return Nothing
         Finally
             tcAnalysis.ResumeLayout()
@@ -359,7 +362,7 @@ Partial Public Class frmAnalysis
             Return NewWorkspace
         Catch ex As Exception
             tcAnalysis.Tabs.Remove(newTab) : newTab.Dispose()
-            CoreFunctions.ShowErrorMessage("Cannot Create Workspece - " & ex.Message & " - " & ex.InnerException.Message, "Read data")
+            CoreFunctions.ShowErrorMessage("Cannot Create Workspece - " & ex.Message & " - " & If(ex.InnerException Is Nothing, "", ex.InnerException.Message), "Read data")
             Return Nothing
         Finally
             tcAnalysis.ResumeLayout()
