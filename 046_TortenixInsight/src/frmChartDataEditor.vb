@@ -190,6 +190,7 @@ Public Class frmChartDataEditor
         ' Only field nodes carry a NodeInfo tag; the four group nodes have none. SingleAutoDrag
         ' and the click handler keep one node selected, so index 0 is the node being dragged.
         ni = tvFieldExplorer.SelectedNodes(0).Tag
+        If ni Is Nothing Then Exit Sub
         ' Only the field name goes into the drag; the node type and data type stay behind in the
         ' tree.
         tvFieldExplorer.DoDragDrop(ni.Data, DragDropEffects.Move)
@@ -233,11 +234,13 @@ Public Class frmChartDataEditor
                         Dim nodNode As UltraTreeNode
                         nodNode = ReportsNode.Nodes.Add(doCurrent.Name)
                         nodNode.Tag = New NodeInfo(NodeTypeEnum.SummaryField, GetType(Double), doCurrent.Name)
+                        nodNode.SetCellValue(tvFieldExplorer.ColumnSettings.RootColumnSet.Columns(0), doCurrent.Name)
                         nodNode.LeftImages.Add(My.Resources.SummaryField)
                     Case ReportTypes.DisplayObjectTypeEnum.TextField
                         Dim nodNode As UltraTreeNode
                         nodNode = ReportsNode.Nodes.Add(doCurrent.Name)
                         nodNode.Tag = New NodeInfo(NodeTypeEnum.TextField, GetType(String), doCurrent.Name)
+                        nodNode.SetCellValue(tvFieldExplorer.ColumnSettings.RootColumnSet.Columns(0), doCurrent.Name)
                         nodNode.LeftImages.Add(My.Resources.TextField16)
                 End Select
             Next
