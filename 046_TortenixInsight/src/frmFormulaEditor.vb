@@ -98,7 +98,7 @@ Public Class frmFormulaEditor
                                 m_FormulaText = txtEditor.Text
                                 MyBase.DialogResult = DialogResult.OK
                             Else
-                                MyBase.DialogResult = DialogResult.Cancel
+                                MyBase.DialogResult = DialogResult.None
                                 Exit Sub
                             End If
                         ' No falls through to Close without saving, so m_FormulaText keeps the
