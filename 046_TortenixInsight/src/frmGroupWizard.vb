@@ -69,8 +69,11 @@ Public Class frmGroupWizard
                 Do While CurrentBand.ChildBands.Count <> 0
                     CurrentBand = CurrentBand.ChildBands(0)
                 Loop
-                PreviousBand.ChildBands.Clear()
-                PreviousBand.Details.Add(CurrentBand.Details(0))
+                If CurrentBand IsNot PreviousBand Then
+                    PreviousBand.ChildBands.Clear()
+                    CurrentBand.Details(0).Parent = PreviousBand
+                    PreviousBand.Details.Add(CurrentBand.Details(0))
+                End If
                 Exit Do
             ElseIf Me.RemovedBands.Contains(CurrentBand) Then
                 PreviousBandB = CType(CurrentBand.Parent, SegmentBase)
@@ -81,11 +84,11 @@ Public Class frmGroupWizard
                     PreviousBandB.ChildBands.Clear()
                     PreviousBandB.ChildBands.Add(NextBand)
                 Else
-                    If CurrentTreeBand.Details.Count <> 0 Then
-                        CurrentDetail = CurrentTreeBand.Details(0)
+                    If CurrentBand.Details.Count <> 0 Then
+                        CurrentDetail = CurrentBand.Details(0)
                         CurrentDetail.Parent = PreviousBandB
                         PreviousBandB.ChildBands.Clear()
-                        CurrentTreeBand.Details.Clear()
+                        CurrentBand.Details.Clear()
                         PreviousBandB.Details.Add(CurrentDetail)
                     End If
                 End If
@@ -96,7 +99,7 @@ Public Class frmGroupWizard
             Else
 
                 ' The real chain ended but the tree still has a band, such as one added at the
-                ' bottom. It takes over the detail, and the walk stops after appending it.
+                ' bottom. It takes over the detail, and the walk continues below it.
                 If CurrentBand Is Nothing Then
                     If PreviousBand.Details.Count <> 0 Then
                         CurrentDetail = PreviousBand.Details(0)
@@ -105,16 +108,19 @@ Public Class frmGroupWizard
                         CurrentTreeBand.Details.Add(CurrentDetail)
                     End If
                     PreviousBand.AddBand(CurrentTreeBand)
-                    Exit Do
+                    CurrentTreeBand.Parent = PreviousBand
+                    CurrentBand = CurrentTreeBand
                 ElseIf CurrentBand IsNot CurrentTreeBand Then
                     PreviousBandB = CType(CurrentTreeBand.Parent, SegmentBase)
                     If CurrentTreeBand.ChildBands.Count <> 0 Then
                         Dim NextBand As Band = CurrentTreeBand.ChildBands(0)
+                        NextBand.Parent = PreviousBandB
                         PreviousBandB.ChildBands.Clear()
                         PreviousBandB.ChildBands.Add(NextBand)
                     Else
                         If CurrentTreeBand.Details.Count <> 0 Then
                             CurrentDetail = CurrentTreeBand.Details(0)
+                            CurrentDetail.Parent = CurrentBand
                             CurrentTreeBand.Details.Clear()
                             CurrentBand.ChildBands.Clear()
                             CurrentBand.Details.Add(CurrentDetail)
@@ -258,7 +264,7 @@ Public Class frmGroupWizard
                 Dim scrollRect As Rectangle = New Rectangle(lastMouseDownPoint, SystemInformation.DragSize)
                 scrollRect.X = CInt(scrollRect.X - SystemInformation.DragSize.Width / 2)
                 scrollRect.Y = CInt(scrollRect.Y - SystemInformation.DragSize.Height / 2)
-                If scrollRect.Contains(point) Then
+                If Not scrollRect.Contains(point) Then
                     treeView.DoDragDrop(treeView.ActiveNode, DragDropEffects.All)
                 End If
 
