@@ -85,6 +85,8 @@ Partial Public Class frmLabelWizard
         ' The sheet no longer matches a named style, so the style drops to "Custom".
         Me.cboLabelStyle.Text = "Custom"
 
+        ' The style handler may have attached the handlers again, so take them off once more.
+        RemoveLabelSizeHandlers()
         AddLabelSizeHandlers()
     End Sub
 
@@ -271,6 +273,7 @@ Partial Public Class frmLabelWizard
         XMLSettings.ConformanceLevel = ConformanceLevel.Fragment
         XMLSettings.IgnoreWhitespace = True
         XMLSettings.IgnoreComments = True
+        XMLSettings.CloseInput = True
 
         Dim Stream As Stream
         ' The resource name comes from this form's namespace, so moving the form to another
@@ -278,41 +281,42 @@ Partial Public Class frmLabelWizard
         ' XmlReader.Create then fails.
         Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(Me.GetType.Namespace & ".LabelDefinitions.xml")
 
-        Dim reader As XmlReader = XmlReader.Create(Stream, XMLSettings)
+        Using reader As XmlReader = XmlReader.Create(Stream, XMLSettings)
 
-        'Position the reader at the root node
-        reader.MoveToContent()
-        If reader.Name.ToLower = "labels" Then
-            Do While reader.Read
-                ' A new style is built on every Read, but only label start elements are stored.
-                Dim tmpLabelStyle As New LabelStyle
+            'Position the reader at the root node
+            reader.MoveToContent()
+            If reader.Name.ToLower = "labels" Then
+                Do While reader.Read
+                    ' A new style is built on every Read, but only label start elements are stored.
+                    Dim tmpLabelStyle As New LabelStyle
 
-                If reader.Name.ToLower = "label" AndAlso reader.IsStartElement Then
-                    ' This walks the attributes. MoveToElement afterwards puts the reader back on
-                    ' the element so the next Read continues from there.
-                    Do While reader.MoveToNextAttribute
-                        Select Case reader.Name.ToLower
-                            Case "name" : tmpLabelStyle.StyleName = reader.Value
-                            Case "pagesize" : tmpLabelStyle.PageSize = reader.Value
-                            Case "pageleftmargin" : tmpLabelStyle.PageLeftMargin = CDbl(reader.Value)
-                            Case "pagetopmargin" : tmpLabelStyle.PageTopMargin = CDbl(reader.Value)
-                            Case "horizontalpitch" : tmpLabelStyle.HorizontalPitch = CDbl(reader.Value)
-                            Case "virticalpitch" : tmpLabelStyle.VirticalPitch = CDbl(reader.Value)
-                            Case "leftmargin" : tmpLabelStyle.LeftMargin = CDbl(reader.Value)
-                            Case "topmargin" : tmpLabelStyle.TopMargin = CDbl(reader.Value)
-                        End Select
-                    Loop
+                    If reader.Name.ToLower = "label" AndAlso reader.IsStartElement Then
+                        ' This walks the attributes. MoveToElement afterwards puts the reader back on
+                        ' the element so the next Read continues from there.
+                        Do While reader.MoveToNextAttribute
+                            Select Case reader.Name.ToLower
+                                Case "name" : tmpLabelStyle.StyleName = reader.Value
+                                Case "pagesize" : tmpLabelStyle.PageSize = reader.Value
+                                Case "pageleftmargin" : tmpLabelStyle.PageLeftMargin = CDbl(reader.Value)
+                                Case "pagetopmargin" : tmpLabelStyle.PageTopMargin = CDbl(reader.Value)
+                                Case "horizontalpitch" : tmpLabelStyle.HorizontalPitch = CDbl(reader.Value)
+                                Case "virticalpitch" : tmpLabelStyle.VirticalPitch = CDbl(reader.Value)
+                                Case "leftmargin" : tmpLabelStyle.LeftMargin = CDbl(reader.Value)
+                                Case "topmargin" : tmpLabelStyle.TopMargin = CDbl(reader.Value)
+                            End Select
+                        Loop
 
-                    m_LabelStyles.Add(tmpLabelStyle.StyleName, tmpLabelStyle)
-                End If
+                        m_LabelStyles.Add(tmpLabelStyle.StyleName, tmpLabelStyle)
+                    End If
 
-                'reposition the reader to the current element
-                reader.MoveToElement()
-            Loop
+                    'reposition the reader to the current element
+                    reader.MoveToElement()
+                Loop
 
-        Else
-            Throw New Exception("The file does not contain a label definition")
-        End If
+            Else
+                Throw New Exception("The file does not contain a label definition")
+            End If
+        End Using
     End Sub
 
     ''' <summary>
