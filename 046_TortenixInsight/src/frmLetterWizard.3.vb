@@ -47,7 +47,9 @@ Partial Public Class frmLetterWizard
                                 tcWizard.Tabs("Welcome").Selected = True
                             Else
                                 'RevSep2017 Removed "Section" tab
-                                If rdoPreset.Checked Then
+                                If rdoDocumentManager.Checked Then
+                                    tcWizard.Tabs("DocumentDefinition").Selected = True
+                                ElseIf rdoPreset.Checked Then
                                     tcWizard.Tabs("Template").Selected = True
                                 Else
                                     tcWizard.Tabs("Publish").Selected = True
@@ -177,7 +179,7 @@ Partial Public Class frmLetterWizard
                             ' The caption is inserted as "{Caption}" at the caret, with Mid being
                             ' 1-based: the first xPosition characters, the field, then the rest.
                             txtLetterContent.Text = Mid(txtLetterContent.Text, 1, xPosition) & "{" & CType(e.Tool.SharedProps, Infragistics.Win.UltraWinToolbars.ToolPropsBase).Caption & "}" & Mid(txtLetterContent.Text, xPosition + 1)
-                            txtLetterContent.SelectionStart = xPosition + CType(e.Tool.SharedProps, Infragistics.Win.UltraWinToolbars.ToolPropsBase).Caption.Length + 3
+                            txtLetterContent.SelectionStart = xPosition + CType(e.Tool.SharedProps, Infragistics.Win.UltraWinToolbars.ToolPropsBase).Caption.Length + 2
                         End If
                     End If
             End Select
@@ -250,7 +252,7 @@ Partial Public Class frmLetterWizard
             Dim Fields As List(Of CoreV4.TableColumnPair) = AnalysisFieldSelectSection.GetFieldNames(10)
             For Each Field In Fields
                 Dim ColumnPosition As Integer = ResolveField(Field)
-                If TypeOf (DataSource) Is System.Data.DataView Then
+                If ColumnPosition >= 0 AndAlso TypeOf (DataSource) Is System.Data.DataView Then
                     ' A space goes only between entries, never before the first one.
                     If Section.Length Then Section.Append(" ")
                     Section.Append("{")
