@@ -200,6 +200,7 @@ Public Class frmPivotWizard
 
                 RaiseEvent Completed(m_AnalysisDataCollection, m_SourceAnalysisDataCollection, Me.ColumnLabelColumnNames, Me.RowLabelColumnNames, Me.SummaryLabelColumnNames)
 
+                MyBase.DialogResult = System.Windows.Forms.DialogResult.OK
                 MyBase.Close()
             Case "Quit"
                 MyBase.DialogResult = System.Windows.Forms.DialogResult.Cancel
