@@ -141,6 +141,10 @@ Public Class frmPublishDocuments : Inherits CoreV4.frmBase
                 ProcessDocuments(AnalysisDocumentData, DocumentReport, DocumentNo)
                 PublishInProgress = PublishInProgress + 1
 
+            Else
+                ' A row published earlier counts as done straight away.
+                PublishInProgress = PublishInProgress + 1
+                Interlocked.Increment(PublishedDocCnt)
             End If
             Application.DoEvents()
         Next
@@ -148,8 +152,8 @@ Public Class frmPublishDocuments : Inherits CoreV4.frmBase
         If DocumentsToPrint = True Then
             ' All print rows are printed together, once the loop has queued every email.
             m_AnalysisDocument.PrintPublishToPrintSections()
-            UpdateDisplay()
         End If
+        UpdateDisplay()
 
     End Sub
 
@@ -157,7 +161,7 @@ Public Class frmPublishDocuments : Inherits CoreV4.frmBase
         Select Case AnalysisDocumentData.PublishMethod
             Case Tortenix.CoreV4.Common.PublishMethodEnum.Print
                 DocumentsToPrint = True
-                PublishedDocCnt += 1
+                Interlocked.Increment(PublishedDocCnt)
 
             Case Tortenix.CoreV4.Common.PublishMethodEnum.Email
 
@@ -175,7 +179,7 @@ Public Class frmPublishDocuments : Inherits CoreV4.frmBase
                     ' straight away.
                     AnalysisDocumentData.PublishMethod = PublishMethodEnum.Print
                     DocumentsToPrint = True
-                    PublishedDocCnt += 1
+                    Interlocked.Increment(PublishedDocCnt)
                 End If
 
         End Select
@@ -199,9 +203,8 @@ Public Class frmPublishDocuments : Inherits CoreV4.frmBase
 
             For DocumentNo As Integer = 0 To m_AnalysisDocument.AnalysisDocumentList.Count - 1
                 Dim AnalysisDocumentData As AnalysisDocumentData = m_AnalysisDocument.AnalysisDocumentList(DocumentNo)
-                ' The notice goes to every row marked EmailandSMS, whatever that row's publish
-                ' result.
-                If AnalysisDocumentData.PortalPublishNotificationMethod = AnalysisDocumentData.PortalPublishNotificationMethodEnum.EmailandSMS Then
+                ' The notice goes to every row marked EmailandSMS whose email was sent.
+                If AnalysisDocumentData.PortalPublishNotificationMethod = AnalysisDocumentData.PortalPublishNotificationMethodEnum.EmailandSMS AndAlso AnalysisDocumentData.PublishStatus = AnalysisDocumentData.PublishStatusEnum.PublishedEmail Then
                     Dim SMS As New SMS
                     Dim SMSList As New List(Of SMS.SendSMSStruct)
                     With SMSList
@@ -258,11 +261,18 @@ Public Class frmPublishDocuments : Inherits CoreV4.frmBase
 
                     AttachmentList.Add(Attachment)
 
-                    ' For Each over a Nothing array throws. That case is reported by the catch
-                    ' below as an attachment problem.
-                    For Each Attachment In m_Attachments
-                        AttachmentList.Add(Attachment)
-                    Next
+                    ' A Nothing array throws here. That case is reported by the catch
+                    ' below as an attachment problem. Each mail gets its own copy of the shared
+                    ' attachments.
+                    SyncLock m_Attachments
+                        For Each SharedAttachment As System.Net.Mail.Attachment In m_Attachments
+                            Dim AttachmentCopy As New System.IO.MemoryStream()
+                            If SharedAttachment.ContentStream.CanSeek Then SharedAttachment.ContentStream.Position = 0
+                            SharedAttachment.ContentStream.CopyTo(AttachmentCopy)
+                            AttachmentCopy.Position = 0
+                            AttachmentList.Add(New System.Net.Mail.Attachment(AttachmentCopy, New System.Net.Mime.ContentType(SharedAttachment.ContentType.ToString())))
+                        Next
+                    End SyncLock
 
                     Dim ErrorMessage As String = ""
 
@@ -300,7 +310,7 @@ Public Class frmPublishDocuments : Inherits CoreV4.frmBase
         ' Raised before the Invoke below, because the Publish throttle loop sleeps on the UI
         ' thread and only sees this count, not the marshalled update. It is also raised on every
         ' failure path, so a failed email still counts toward completion.
-        PublishedDocCnt += 1
+        Interlocked.Increment(PublishedDocCnt)
 
 
         Try
