@@ -158,6 +158,7 @@ Partial Public Class frmPublishWizard
                         Dim i As New Infragistics.Win.UltraWinListView.UltraListViewItem
                         lvAttachments.Items.Add(i)
                         i.Value = "Clipboard.Jpeg"
+                        mstream.Position = 0
                         ' Clipboard attachments carry their content in Tag. File attachments only
                         ' carry a path in Value.
                         i.Tag = mstream
