@@ -112,6 +112,13 @@ Partial Public Class frmPublishWizard
             ' dropped and every item is rebuilt. Each prompt overwrites blnRetry, so the answer to
             ' the last failure in a pass decides whether it repeats.
             If blnRetry = True Then
+                For Each aBuilt As System.Net.Mail.Attachment In lstAttach
+                    Dim blnOwnStream As Boolean = True
+                    For Each itmCheck As Infragistics.Win.UltraWinListView.UltraListViewItem In lvAttachments.Items
+                        If itmCheck.Tag Is aBuilt.ContentStream Then blnOwnStream = False
+                    Next
+                    If blnOwnStream Then aBuilt.Dispose()
+                Next
                 lstAttach = New List(Of System.Net.Mail.Attachment)
             End If
 
