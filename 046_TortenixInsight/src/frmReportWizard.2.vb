@@ -222,7 +222,7 @@ Partial Public Class frmReportWizard
                     ' Going back mirrors the jumps made by Next. The existing-file path returns
                     ' straight to Start. The document library path goes from Finish to
                     ' DocumentDefinition, then to Start. A new definition steps back one tab at a
-                    ' time.
+                    ' time, except that the tab it reached from Start returns straight to Start.
                     If tcWizard.SelectedTab.Index > 0 Then
                         If rdoExistingDefinition.Checked Then
                             tcWizard.Tabs("Start").Selected = True
@@ -234,6 +234,8 @@ Partial Public Class frmReportWizard
                                 tcWizard.Tabs("DocumentDefinition").Selected = True
 
                             End If
+                        ElseIf tcWizard.SelectedTab.Index = tcWizard.Tabs("Start").Index + 2 Then
+                            tcWizard.Tabs("Start").Selected = True
                         Else
                             tcWizard.Tabs(tcWizard.SelectedTab.Index - 1).Selected = True
                         End If
