@@ -146,6 +146,7 @@ Partial Public Class frmReportWizard
                 tvSelectedGroups.Nodes.Add(_Node)
             End If
             GetLastSummaryNode.Nodes.Add(_Node.Clone)
+            optSection.Items.Add(_Node.Text, _Node.Text)
         Loop
         tvSelectedGroups.ExpandAll()
         tvSelectedSummaryFields.ExpandAll()
@@ -212,8 +213,8 @@ Partial Public Class frmReportWizard
                 End If
                 _SelectedNodes.Selected = True
                 tvSelectedGroups.ExpandAll()
+                MoveSummerizedGroupUp(_SelectedNodes.Key)
             End If
-            MoveSummerizedGroupUp(_SelectedNodes.Key)
         End If
 
     End Sub
@@ -284,6 +285,9 @@ Partial Public Class frmReportWizard
         Dim _NodeSummary As UltraTreeNode = tvSelectedSummaryFields.Nodes(tvSelectedSummaryFields.Nodes.Count - 1)
 
         Do While _NodeSummary.Nodes.Count <> 0
+            If DirectCast(_NodeSummary.Nodes(_NodeSummary.Nodes.Count - 1).Tag, ReportDesignField).FieldType <> ReportDesignField.ReportDesignFieldTypeEnum.GroupField Then
+                Exit Do
+            End If
             _NodeSummary = _NodeSummary.Nodes(_NodeSummary.Nodes.Count - 1)
         Loop
         Return _NodeSummary
@@ -382,12 +386,14 @@ Partial Public Class frmReportWizard
                         _NodeSubGroup.Remove()
                     End If
                 Next
-                _NodeSubGroup = _Node.Nodes(0)
-                _NodeSubGroup.Remove()
-                If _NodeParent Is Nothing Then
-                    tvSelectedSummaryFields.Nodes.Add(_NodeSubGroup)
-                Else
-                    _NodeParent.Nodes.Add(_NodeSubGroup)
+                If _Node.Nodes.Count <> 0 Then
+                    _NodeSubGroup = _Node.Nodes(0)
+                    _NodeSubGroup.Remove()
+                    If _NodeParent Is Nothing Then
+                        tvSelectedSummaryFields.Nodes.Add(_NodeSubGroup)
+                    Else
+                        _NodeParent.Nodes.Add(_NodeSubGroup)
+                    End If
                 End If
             End If
 
@@ -425,7 +431,7 @@ Partial Public Class frmReportWizard
             If Not _NodeSubGroup Is Nothing Then
                 _Node.Remove()
                 _NodeParent = _NodeSubGroup.Parent
-                If _Node.Nodes.Count <> 0 Then
+                If _Node.Nodes.Count <> 0 AndAlso DirectCast(_Node.Nodes(_Node.Nodes.Count - 1).Tag, ReportDesignField).FieldType = ReportDesignField.ReportDesignFieldTypeEnum.GroupField Then
                     _NodeChildGroup = _Node.Nodes(_Node.Nodes.Count - 1)
                     _NodeChildGroup.Remove()
                     _NodeSubGroup.Nodes.Add(_NodeChildGroup)
@@ -455,7 +461,7 @@ Partial Public Class frmReportWizard
                 ' The group below takes this node's place and this node becomes its child,
                 ' carrying its own summary fields along.
                 _NodeSubGroup = _Node.Nodes(_Node.Nodes.Count - 1)
-                If _NodeSubGroup.Nodes.Count <> 0 Then
+                If _NodeSubGroup.Nodes.Count <> 0 AndAlso DirectCast(_NodeSubGroup.Nodes(_NodeSubGroup.Nodes.Count - 1).Tag, ReportDesignField).FieldType = ReportDesignField.ReportDesignFieldTypeEnum.GroupField Then
                     _NodeChildGroup = _NodeSubGroup.Nodes(_NodeSubGroup.Nodes.Count - 1)
                     _NodeChildGroup.Remove()
                 End If
@@ -642,7 +648,7 @@ Partial Public Class frmReportWizard
         If tvSelectedSummaryFields.SelectedNodes.Count <> 0 Then
             Dim _Node As UltraTreeNode = tvSelectedSummaryFields.SelectedNodes(0)
             If DirectCast(_Node.Tag, ReportDesignField).FieldType = ReportDesignField.ReportDesignFieldTypeEnum.SummaryField Then
-                If _Node.Index < _Node.Parent.Nodes.Count - 1 Then
+                If _Node.Index < _Node.Parent.Nodes.Count - 1 AndAlso DirectCast(_Node.Parent.Nodes(_Node.Index + 1).Tag, ReportDesignField).FieldType = ReportDesignField.ReportDesignFieldTypeEnum.SummaryField Then
                     Dim _NodeParent As UltraTreeNode = _Node.Parent
                     Dim _Index As Int16 = _Node.Index
                     _Node.Remove()
