@@ -326,6 +326,7 @@ Public Class frmWorkspaceWizard
                     While theStream.Peek() <> -1
                         sb.Append(theStream.ReadLine() & vbCr & vbLf)
                     End While
+                    theStream.Close()
                     ' Display the output.
                     txtSQL.Text = sb.ToString
 
@@ -369,7 +370,7 @@ Public Class frmWorkspaceWizard
             Me.TimerProgress.Start()
             If Me.BackgroundWorker1.IsBusy Then Me.BackgroundWorker1.CancelAsync()
             ' DoWork treats any argument other than "GetServers" as a server name.
-            Me.BackgroundWorker1.RunWorkerAsync(Me.cboSQLServer.Value)
+            If Not Me.BackgroundWorker1.IsBusy Then Me.BackgroundWorker1.RunWorkerAsync(Me.cboSQLServer.Value)
         End If
     End Sub
 
@@ -499,6 +500,7 @@ Public Class frmWorkspaceWizard
                         End If
 
                         Dim newconnection As New Connection
+                        newconnection.ConnectionName = Me.txtConnectionName.Text
                         newconnection.ConnectionType = Connection.ConnectionTypeEnum.Access
                         newconnection.FileName = Me.txtAccessDatabase.Text
                         newconnection.SQLPassword = Me.txtAccessPassword.Text
@@ -756,7 +758,7 @@ Public Class frmWorkspaceWizard
                     Next
 
                 Catch ex As Exception
-
+                    Throw
                 End Try
 
                 'retrun the new dataset of databases as a result
@@ -833,7 +835,9 @@ Public Class frmWorkspaceWizard
 
 
         Catch ex As Exception
-
+            If e.Error IsNot Nothing Then
+                CoreFunctions.ShowErrorMessage("The databases cannot be listed - " & e.Error.Message, "Find Databases")
+            End If
         End Try
 
     End Sub
