@@ -321,7 +321,9 @@ Public Class ucSaveDefinitionAs
         fd.FilterIndex = 1
         ' Allows naming a file that does not exist yet.
         fd.CheckFileExists = False
-        fd.ShowDialog()
+        If fd.ShowDialog().GetValueOrDefault() Then
+            SaveLocation = Path.GetDirectoryName(fd.FileName)
+        End If
 
     End Sub
 
@@ -361,7 +363,7 @@ Public Class ucSaveDefinitionAs
             End Select
 
           ElseIf SaveToDefault Then                       '// overwrite existing;
-            If Bootstrapper.UseVisualStudioVersionReports Then
+            If Bootstrapper.UseVisualStudioVersionReports AndAlso vmInsightDocument.DesignFileName <> "" Then
                 FileName = vmInsightDocument.DesignFileName
                 Dim FI As New IO.FileInfo(FileName)
                 If FI.Exists Then
@@ -422,13 +424,13 @@ Public Class ucSaveDefinitionAs
                             Dim dd As Byte() = SER.SerialiseCustomDefinition(FullName, vmInsightDocument.Design)
                         Else
                             ' Create is only called when the directory is missing.
-                            Dim di As New IO.DirectoryInfo(Path.GetDirectoryName(SaveLocation))
+                            Dim di As New IO.DirectoryInfo(SaveLocation)
                             If Not di.Exists Then di.Create()
                             FullName = SaveLocation & "\" & FullName
                             Dim S As New ReportSerialiser
                             S.SaveDesign(FullName, vmInsightDocument.Design)
-                            ' Only the file name is stored here, not the folder.
-                            vmInsightDocument.DesignFileName = Path.GetFileName(FullName)
+                            ' The full path is stored here, including the folder.
+                            vmInsightDocument.DesignFileName = FullName
                         End If
                     Case IInsightDocumentViewModel.TortenixDocumentTypeEnum.Label
                         ' Same rule as for reports: "Tag" becomes "Tag.lblx", and "Tag.lblx" is
@@ -443,7 +445,7 @@ Public Class ucSaveDefinitionAs
                         If SaveToCustomDefinition Then
 
                         Else
-                            Dim di As New IO.DirectoryInfo(Path.GetDirectoryName(SaveLocation))
+                            Dim di As New IO.DirectoryInfo(SaveLocation)
                             If Not di.Exists Then di.Create()
                             FullName = SaveLocation & "\" & FullName
                         End If
