@@ -298,6 +298,7 @@ Public Class MainWindowViewModel
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Process Downloaded Files")
             RaiseEvent UpdateComplete(Me, New EventArgs())
+            Exit Sub
         End Try
 
 
@@ -317,6 +318,7 @@ Public Class MainWindowViewModel
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Create Archive")
             RaiseEvent UpdateComplete(Me, New EventArgs())
+            Exit Sub
         End Try
 
         Dim components = From i In Doc.Descendants("Component") Select i
@@ -385,7 +387,7 @@ Public Class MainWindowViewModel
                         If fiOldE.Exists Then fiOldE.Delete()
                         Dim fiOld As FileInfo = New FileInfo(ExecutingFolder & "\" & fiUpdate.Name)
 
-                        fiOld.MoveTo(ExecutingFolder & "\" & fiUpdate.Name & ".old")
+                        If fiOld.Exists Then fiOld.MoveTo(ExecutingFolder & "\" & fiUpdate.Name & ".old")
                         fiUpdate.CopyTo(ExecutingFolder & "\" & fiUpdate.Name, True)
                     Catch ex As Exception
 
