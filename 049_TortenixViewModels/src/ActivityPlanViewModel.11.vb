@@ -30,6 +30,7 @@ Partial Public Class ActivityPlanViewModel
 
                 '  Need to refresh?
                 If m_GroupID_GroupLK Is Nothing OrElse m_GroupID_GroupLK.ID <> GroupID Then
+                    m_GroupID_GroupLK = Nothing
                     ' The parent collection's list takes precedence: this item's own GroupLK is
                     ' searched only when there is no parent collection.
                     If ParentCollection IsNot Nothing Then
