@@ -16,7 +16,7 @@ Partial Public Class ActivityPlanViewModel
             Exit Sub
         End If
         ' In create mode the parent records are left unmarked.
-        If ParentCollection.ActivityPlanMode <> ActivityPlanViewModelCollection.ActivityPlanModeEnum.CreateMode Then
+        If ParentCollection IsNot Nothing AndAlso ParentCollection.ActivityPlanMode <> ActivityPlanViewModelCollection.ActivityPlanModeEnum.CreateMode Then
             ParentCollection.ParentViewModel.Modified = True
             ParentCollection.ParentRecordCardViewModel.Modified = True
         End If
