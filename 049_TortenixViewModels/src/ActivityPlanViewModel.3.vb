@@ -87,6 +87,7 @@ Partial Public Class ActivityPlanViewModel
           ' The cached lookup is reused while its ID still matches ServiceType. Otherwise the
           ' parent's list is searched when attached, else this item's own list. The search is
           ' linear and stops at the first matching ID.
+          m_ServiceType_ServiceTypeLK = Nothing
           If ParentCollection IsNot Nothing Then
             For Each LK As LKServiceTypeViewModel In ParentCollection.ServiceTypeLK
               If LK.ID = ServiceType Then
