@@ -787,6 +787,7 @@ Partial Public Class ActivityPlanViewModel
             ' The cached view model is reused only while its ID still equals Activity. After
             ' Activity changes, the next read scans the list again.
             If m_Activity_ActivityLK Is Nothing OrElse m_Activity_ActivityLK.ID <> Me.Activity Then
+                m_Activity_ActivityLK = Nothing
 
                 ' With a parent collection, the collection's shared lookup list is searched; a
                 ' detached item searches its own ActivityLK instead.
