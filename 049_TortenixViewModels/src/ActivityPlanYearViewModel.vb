@@ -2296,8 +2296,8 @@ Partial Public Class ActivityPlanYearViewModel
         Dim UnAvailableTimes As New Dictionary(Of Guid, List(Of PupilActivityWB.UnAvailable))
         Dim selectedtimes As New List(Of PupilActivityWB.UnAvailable)
         Dim SessionList As New List(Of Integer)
-        ' Seven entries are passed, all False.
-        Dim DayList As Boolean() = {False, False, False, False, False, False, False}
+        ' Seven entries are passed, Sunday first, and all are False unless Set Day is ticked.
+        Dim DayList As Boolean() = {SetDay_IsChecked AndAlso DaySunday, SetDay_IsChecked AndAlso DayMonday, SetDay_IsChecked AndAlso DayTuesday, SetDay_IsChecked AndAlso DayWednesday, SetDay_IsChecked AndAlso DayThursday, SetDay_IsChecked AndAlso DayFriday, SetDay_IsChecked AndAlso DaySaturday}
 
         'Get Schedules
         If Term1Sessions > 0 Then SessionList.Add(Term1Sessions)
