@@ -547,6 +547,7 @@ Inherits Tortenix.Core.ViewModels.ListModifyItemBaseViewModel
 			ElseIf (ParentCollection Is Nothing AndAlso AcademicYearLK Is Nothing) Then
 				Return Nothing
 			ElseIf (m_AcademicYear_AcademicYearLK Is Nothing OrElse m_AcademicYear_AcademicYearLK.ID <> Me.AcademicYear()) Then
+				m_AcademicYear_AcademicYearLK = Nothing
 				If ParentCollection IsNot Nothing Then
 					For Each item In ParentCollection.AcademicYearLK
 						If item.ID = Me.AcademicYear() Then
