@@ -253,11 +253,11 @@ Public Class ActivityRateChargeViewModelCollection
         Dim DeleteList As New List(Of Guid)
 
         ' The update branch comes first. A deleted item whose lookup has ModifyProperties set
-        ' goes into UpdateList, not DeleteList.
+        ' goes into DeleteList, not UpdateList.
         For Each m In (From x In vmList
                        Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
 
-            If m.LKActivityRateChargeViewModel IsNot Nothing AndAlso m.LKActivityRateChargeViewModel.ModifyProperties Then
+            If Not m.ItemModelBase.IsDeleted AndAlso m.LKActivityRateChargeViewModel IsNot Nothing AndAlso m.LKActivityRateChargeViewModel.ModifyProperties Then
                 Dim newSyncActivityRateChargeModel As New syncActivityRateChargeModel With {.ActivityRateCharge = m.ActivityRateCharge,
                                                          .ActivityRate = m.ActivityRate,
                                                          .AcademicYear = m.AcademicYear,
