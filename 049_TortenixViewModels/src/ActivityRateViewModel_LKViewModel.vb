@@ -203,8 +203,10 @@ Partial Public Class ActivityRateViewModel
             Dim lkItem As LKActivityRateViewModel = Nothing
             If LKActivityRateViewModelCollection IsNot Nothing Then
                 lkItem = LKActivityRateViewModelCollection.vmLK.Where(Function(lk) lk.ID = ActivityRate).FirstOrDefault()
-                Dim lkModel As Tortenix.Models.LKActivityRateModel = lkItem.LKActivityRateModel
-                LKActivityRateViewModelCollection.vmLK.Remove(lkItem)
+                If lkItem IsNot Nothing Then
+                    Dim lkModel As Tortenix.Models.LKActivityRateModel = lkItem.LKActivityRateModel
+                    LKActivityRateViewModelCollection.vmLK.Remove(lkItem)
+                End If
             End If
             Await ActivityRateProxy.DeleteActivityRateToSyncAsync(True, ActivityRate, False)
         End If
