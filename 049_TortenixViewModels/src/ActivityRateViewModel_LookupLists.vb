@@ -34,7 +34,13 @@ Partial Public Class ActivityRateViewModel
        Dim AcademicYearProxy As New Tortenix.DataProxy.AcademicYearProxy
        ' After ConfigureAwait(False) the rest of this method may run off the UI thread, including
        ' the change notifications below.
-       Dim ServerReply As Tortenix.Models.ServerLKModelListReplyContext(Of Tortenix.Models.LKAcademicYearModel) = Await AcademicYearProxy.AcademicYearLookupAsync("", False).ConfigureAwait(False)
+       Dim ServerReply As Tortenix.Models.ServerLKModelListReplyContext(Of Tortenix.Models.LKAcademicYearModel) = Nothing
+       Try
+           ServerReply = Await AcademicYearProxy.AcademicYearLookupAsync("", False).ConfigureAwait(False)
+       Catch
+           LookupsLoaded = False
+           Throw
+       End Try
        Dim lkList As New List(Of LKAcademicYearViewModel)
        If ServerReply.Success Then
            For Each lkItem In ServerReply.ModelList
@@ -45,12 +51,13 @@ Partial Public Class ActivityRateViewModel
            AcademicYearLK = lkList
        Else
            AcademicYearLK = New List(Of LKAcademicYearViewModel)()
+           LookupsLoaded = False
        End If
        RaisePropertyChanged(NameOf(AvailableAcademicYearLK))
        RaisePropertyChanged("AcademicYear_DisplayName")
        RaisePropertyChanged("AcademicYear_DisplayName")
             End If
-            Return True
+            Return LookupsLoaded
     End Function
 
 	
