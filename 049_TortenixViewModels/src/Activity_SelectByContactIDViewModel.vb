@@ -165,7 +165,6 @@ Public Property Booker_IsChecked As Boolean
     If value = False Then
       Booker = Nothing
     Else
-      Booker = Nothing
     End If
     RaisePropertyChanged("Booker_IsChecked")
     RaisePropertyChanged("Booker_Visible")
@@ -250,7 +249,6 @@ Public Property Debtor_IsChecked As Boolean
     If value = False Then
       Debtor = Nothing
     Else
-      Debtor = Nothing
     End If
     RaisePropertyChanged("Debtor_IsChecked")
     RaisePropertyChanged("Debtor_Visible")
@@ -939,7 +937,6 @@ Public Property InvoiceTransID_IsChecked As Boolean
     If value = False Then
       InvoiceTransID = Nothing
     Else
-      InvoiceTransID = Nothing
     End If
     RaisePropertyChanged("InvoiceTransID_IsChecked")
     RaisePropertyChanged("InvoiceTransID_Visible")
