@@ -762,7 +762,7 @@ Public Class ApplicationAuditionItemViewModel
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.ShowCheckNone
           If ViewMode = ViewModeEnum.ViewMode Then
-            If ExamYear = 0 Then Return False
+            If ExamYear.GetValueOrDefault() = 0 Then Return False
             Return True
           Else
             Return True
