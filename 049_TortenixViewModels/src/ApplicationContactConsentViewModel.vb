@@ -764,6 +764,7 @@ Public Class ApplicationContactConsentViewModel
             ' Check that we have a value for the Lk Foreign Key.
             ' then attempt to find the ID in the assigned list collection, either from the parentcollections list or the local list.
             If m_ConsentQuestion_ConsentQuestionLK Is Nothing OrElse m_ConsentQuestion_ConsentQuestionLK.ID <> ConsentQuestion Then
+                m_ConsentQuestion_ConsentQuestionLK = Nothing
                 ' The parent's list cannot be Nothing here, because the branch above returned when
                 ' it was.
                 If ParentCollection IsNot Nothing Then
