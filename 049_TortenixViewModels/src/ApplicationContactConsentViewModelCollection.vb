@@ -151,6 +151,9 @@ Public Class ApplicationContactConsentViewModelCollection
             Else
                 ' Leaves out archived questions. For example, 5 questions with 2 archived
                 ' gives 3 available.
+                If Me.ConsentQuestionLK Is Nothing Then
+                    Return New List(Of LKConsentQuestionViewModel)
+                End If
                 Return (From x In Me.ConsentQuestionLK Where x.Archive = False).ToList
             End If
         End Get
