@@ -29,7 +29,6 @@ Partial Public Class ApplicationLineViewModel
       If Not value Then
         Contact2RelationshipType = Nothing
       Else
-        Contact2RelationshipType = Nothing
       End If
 
       RaisePropertyChanged("Contact2RelationshipType_IsChecked")
