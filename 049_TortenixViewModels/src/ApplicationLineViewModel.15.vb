@@ -146,6 +146,7 @@ Partial Public Class ApplicationLineViewModel
           ' The list is searched only when nothing is cached or the cached item's ID differs
           ' from VATCode, so repeated reads for the same code cost one comparison.
           If m_VATCode_VATCodeLK Is Nothing OrElse m_VATCode_VATCodeLK.ID <> VATCode Then
+            m_VATCode_VATCodeLK = Nothing
             ' Lines inside a collection share the collection's VAT code list; a standalone line
             ' searches its own VATCodeLK list.
             If ParentCollection IsNot Nothing Then
