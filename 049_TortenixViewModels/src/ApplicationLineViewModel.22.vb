@@ -517,7 +517,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblContact", "CreatedDate")> _
     Public ReadOnly Property Contact2ID_CreatedDate As Date
         Get
-            Return If(Bootstrapper.isDesignMode, CDate("01-Jan-2000"), Contact2ID_ContactLK?.CreatedDate)
+            Return If(Bootstrapper.isDesignMode, CDate("01-Jan-2000"), If(Contact2ID_ContactLK?.CreatedDate, Date.MinValue))
         End Get
     End Property
     Public ReadOnly Property Contact2ID_CreatedDate_Formatted As String
@@ -610,7 +610,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblContact", "ContactCategory")> _
     Public ReadOnly Property Contact2ID_ContactCategory As Integer
         Get
-            Return If(Bootstrapper.isDesignMode, CInt(1), Contact2ID_ContactLK?.ContactCategory)
+            Return If(Bootstrapper.isDesignMode, CInt(1), If(Contact2ID_ContactLK?.ContactCategory, 0))
         End Get
     End Property
     Public ReadOnly Property Contact2ID_ContactCategory_Label As String
