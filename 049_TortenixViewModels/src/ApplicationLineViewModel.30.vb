@@ -23,8 +23,9 @@ Partial Public Class ApplicationLineViewModel
     If m_InvoiceLineTransID_DLInvoiceLineLK Is Nothing _
        OrElse m_InvoiceLineTransID_DLInvoiceLineLK.ID <> InvoiceLineTransID Then
 
+      ' Without an ID there is nothing to look up; .Value throws on Nothing.
+      If Not InvoiceLineTransID.HasValue Then Exit Function
       Dim prox As New DLInvoiceLineProxy
-      ' With no cached lookup, InvoiceLineTransID must hold a value; .Value throws on Nothing.
       Dim mr = Await prox.DLInvoiceLineLookupItemAsync(InvoiceLineTransID.Value, False)
       If mr.Success = False Then
         ' The old cache stays and nothing is raised, so a later call retries.
