@@ -286,7 +286,6 @@ Partial Public Class ApplicationLineViewModel
             If value = False Then
                 Me.Contact1RelationshipType = Nothing
             Else
-                Me.Contact1RelationshipType = Nothing
             End If
 
             RaisePropertyChanged("Contact1RelationshipType_IsChecked")
