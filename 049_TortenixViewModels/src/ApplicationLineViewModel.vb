@@ -423,7 +423,6 @@ Partial Public Class ApplicationLineViewModel
       If Not value Then
         Me.ActivityID = Nothing
       Else
-        Me.ActivityID = Nothing
       End If
       MyBase.RaisePropertyChanged(NameOf(ActivityID_IsChecked))
       ' Visibility in editing mode follows ActivityID.HasValue, so it is raised again whenever the
