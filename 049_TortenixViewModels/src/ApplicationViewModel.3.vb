@@ -383,7 +383,6 @@ Inherits ListModifyItemBaseViewModel
       If value = False Then
         PaymentTransaction = Nothing
       Else
-        PaymentTransaction = Nothing
       End If
       RaisePropertyChanged(NameOf(PaymentTransaction_IsChecked))
       RaisePropertyChanged(NameOf(PaymentTransaction_Visible))
