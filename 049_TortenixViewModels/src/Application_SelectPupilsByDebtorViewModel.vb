@@ -93,7 +93,6 @@ Public Class Application_SelectPupilsByDebtorViewModel
       If Not value Then
         PupilID = Nothing
       Else
-        PupilID = Nothing
       End If
       RaisePropertyChanged("PupilID_IsChecked")
       RaisePropertyChanged("PupilID_Visible")
