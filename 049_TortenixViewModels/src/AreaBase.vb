@@ -39,7 +39,7 @@ Public MustInherit Class AreaBase
         ' 15. The sum must stay within 32767.
         Dim total As Int16 = 0
         For Each sa In Me.SubAreas
-          total += sa.VisibleHeight(EvaluatorAssembly, Me.DataRow)
+          total += sa.VisibleHeight(EvaluatorAssembly, DataRow)
         Next
         Return total
       Else
