@@ -41,6 +41,7 @@ Partial Public Class AuditionApplicantItemViewModel
         If (m_Subject_SubjectLK IsNot Nothing) AndAlso (m_Subject_SubjectLK.ID = Subject) Then
 
         Else
+          m_Subject_SubjectLK = Nothing
           ' The collection's list takes precedence over the item's own SubjectLK whenever a
           ' collection exists. The search is linear, and with duplicate IDs the first match
           ' wins.
