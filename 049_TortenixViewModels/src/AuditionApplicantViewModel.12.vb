@@ -333,6 +333,7 @@ Partial Public Class AuditionApplicantViewModel
                     ' changing DiscountCodeID forces a fresh search on the next read.
                     If m_DiscountCodeID_DiscountCodeLK Is Nothing OrElse
                             m_DiscountCodeID_DiscountCodeLK.ID <> DiscountCodeID Then
+                        m_DiscountCodeID_DiscountCodeLK = Nothing
                         ' The list is taken from the parent collection when there is one,
                         ' otherwise from this row's own DiscountCodeLK, matching the two load
                         ' checks above.
