@@ -64,6 +64,7 @@ Partial Public Class AuditionApplicantViewModel
             End If
           End If
           If fetchNeeded Then
+            m_InterestSource_InterestSourceLK = Nothing
             If ParentCollection Is Nothing Then
               ' The search is linear and stops at the first matching ID, so duplicate IDs
               ' resolve to the earliest entry.
