@@ -15,15 +15,25 @@ Partial Public Class AuditionApplicantViewModel
       If ChangePropertyValue(m_AuditionDetails_Expanded, Value) Then
         RaisePropertyChanged(NameOf(AuditionDetails_Expanded))
         If Value Then
-          ' This runs on a pool thread, and the setter returns before the load finishes.
+          ' This runs on the calling thread, and the setter returns before the load finishes.
           ' Collapsing does not clear loaded items.
-          System.Threading.Tasks.Task.Run(Async Function()
-            Dim ctx = Await LoadLKAuditionApplicantItemsAsync()
-          End Function)
+          LoadAuditionItemsOnExpand()
         End If
       End If
     End Set
   End Property
+
+  Private m_AuditionItemsLoading As Boolean
+
+  Private Async Sub LoadAuditionItemsOnExpand()
+    If m_AuditionItemsLoading Then Return
+    m_AuditionItemsLoading = True
+    Try
+      Await LoadLKAuditionApplicantItemsAsync()
+    Finally
+      m_AuditionItemsLoading = False
+    End Try
+  End Sub
 
   Public Overrides Async Sub TabIndexChanged(NewTabIndex As Integer)
     Select Case NewTabIndex
