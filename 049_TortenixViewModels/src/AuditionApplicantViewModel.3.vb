@@ -681,7 +681,7 @@ Partial Public Class AuditionApplicantViewModel
             If ParentCollection IsNot Nothing Then Return ParentCollection.AuditionLK Else Return m_AuditionLK
         End Get
         Set(value As List(Of LKAuditionViewModel))
-            If ChangePropertyValue(m_AuditionLK, value, "") Then RaisePropertyChanged("Audition")
+            If ChangePropertyValue(m_AuditionLK, value, "") Then RaisePropertyChanged("AuditionLK")
         End Set
     End Property
 
