@@ -337,6 +337,7 @@ Partial Public Class AuditionApplicantViewModel
                     ' Otherwise the full list is searched, inactive entries included, so an
                     ' audition that has since been deactivated still resolves.
                     If m_Audition_AuditionLK Is Nothing OrElse m_Audition_AuditionLK.ID <> Audition Then
+                        m_Audition_AuditionLK = Nothing
                         If ParentCollection IsNot Nothing Then
                             For Each lk In ParentCollection.AuditionLK
                                 If lk.ID = Audition Then
