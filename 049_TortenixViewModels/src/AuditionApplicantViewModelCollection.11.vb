@@ -24,6 +24,10 @@ Partial Public Class AuditionApplicantViewModelCollection
     If StudyMemberViewModelCollection Is Nothing Then
       StudyMemberViewModelCollection = New StudyMemberViewModelCollection(ParentRecordCardViewModel, ParentContainerViewModel, ParentViewModel, False)
       blnResult = Await StudyMemberViewModelCollection.LoadLookups()
+      If Not blnResult Then
+        StudyMemberViewModelCollection = Nothing
+        Return New ServerReplyContext(False)
+      End If
     End If
 
     'Get Study Items
