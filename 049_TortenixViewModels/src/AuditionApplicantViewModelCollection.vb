@@ -117,7 +117,7 @@ Partial Public Class AuditionApplicantViewModelCollection
         ' Matching is by ID. If no item has this ID, FirstOrDefault returns Nothing.
         Dim CurrentViewModel = (From ItemToUpdate In Me.vmList Where ItemToUpdate.ID = ID).FirstOrDefault
         ' An empty name signals that all properties of the matching item changed.
-        CurrentViewModel.RaisePropertyChanged("")
+        If Not CurrentViewModel Is Nothing Then CurrentViewModel.RaisePropertyChanged("")
     End Sub
 #End Region
 #Region " Sub Properties: Parent Driven"
