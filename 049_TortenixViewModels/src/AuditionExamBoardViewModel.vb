@@ -464,6 +464,7 @@ Public Class AuditionExamBoardViewModel
         ' The cached entry is searched again only when it is empty or its ID differs from
         ' ExamBoard. The scan is linear and the first matching ID wins.
         If Me.m_ExamBoard_ExamBoardLK Is Nothing OrElse Me.m_ExamBoard_ExamBoardLK.ID <> Me.ExamBoard Then
+          Me.m_ExamBoard_ExamBoardLK = Nothing
           If Me.ParentCollection IsNot Nothing Then
             For Each l In Me.ParentCollection.ExamBoardLK
               If l.ID = Me.ExamBoard Then
