@@ -195,9 +195,9 @@ Public Class AuditionExamBoardViewModelCollection : Inherits ListBaseViewModelCo
 		Dim listSyncDeleteIDs As List(Of Guid) = New List(Of Guid)
 
 		For Each li As AuditionExamBoardViewModel In vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
-			' The first branch wins, so a deleted item whose lookup has ModifyProperties set
-			' goes to the sync update list, not to the sync delete list.
-			If li.LKAuditionExamBoardViewModel IsNot Nothing AndAlso li.LKAuditionExamBoardViewModel.ModifyProperties Then
+			' A deleted item always goes to the sync delete list, even when its lookup has
+			' ModifyProperties set.
+			If Not li.ItemModelBase.IsDeleted AndAlso li.LKAuditionExamBoardViewModel IsNot Nothing AndAlso li.LKAuditionExamBoardViewModel.ModifyProperties Then
 				Dim syncAuditionExamBoardModel As New syncAuditionExamBoardModel
 				With syncAuditionExamBoardModel
 					.AuditionExamBoard = li.AuditionExamBoard
