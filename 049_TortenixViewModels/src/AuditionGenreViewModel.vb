@@ -375,6 +375,7 @@ Partial Public Class AuditionGenreViewModel
             ElseIf Me.ParentCollection Is Nothing AndAlso Me.GenreLK Is Nothing Then
                 Return Nothing
             ElseIf m_Genre_GenreLK Is Nothing OrElse Not m_Genre_GenreLK.ID = Me.Genre Then
+                m_Genre_GenreLK = Nothing
                 If Not Me.ParentCollection Is Nothing Then
                     For Each plk As LKGenreViewModel In Me.ParentCollection.GenreLK
                         If plk.ID = Me.Genre Then
