@@ -1268,7 +1268,7 @@ Public Property AuditionLK As List(Of LKAuditionViewModel)
   End Get
   Set(value As List(Of LKAuditionViewModel))
     If ChangePropertyValue(m_AuditionLK, value, "") Then
-      RaisePropertyChanged("Audition")
+      RaisePropertyChanged("AuditionLK")
     End If
   End Set
 End Property
