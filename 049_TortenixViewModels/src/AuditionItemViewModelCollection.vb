@@ -194,10 +194,10 @@ Public Class AuditionItemViewModelCollection
         Dim ItemListToAdd As New List(Of syncAuditionItemModel)
         Dim ItemListToDelete As New List(Of Guid)
 
-        ' An item whose lookup reports ModifyProperties goes to the sync-add list even if it
-        ' is deleted; only the other deleted items go to the delete list.
+        ' An item whose lookup reports ModifyProperties goes to the sync-add list unless it
+        ' is deleted; deleted items go to the delete list.
         For Each AuditionItemViewModel In vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
-            If AuditionItemViewModel.LKAuditionItemViewModel IsNot Nothing AndAlso
+            If Not AuditionItemViewModel.ItemModelBase.IsDeleted AndAlso AuditionItemViewModel.LKAuditionItemViewModel IsNot Nothing AndAlso
                             AuditionItemViewModel.LKAuditionItemViewModel.ModifyProperties Then
                 Dim ItemModel As New syncAuditionItemModel With {
                     .AuditionItem = AuditionItemViewModel.AuditionItem,
