@@ -446,6 +446,7 @@ Partial Public Class AuditionSubjectViewModel
             ElseIf ParentCollection Is Nothing AndAlso SubjectLK Is Nothing Then ' this is link the Audition subject model being used as a stand alone as part of the Designer
                 Return Nothing
             ElseIf m_Subject_SubjectLK Is Nothing OrElse m_Subject_SubjectLK.ID <> Subject Then
+                m_Subject_SubjectLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each itm In ParentCollection.SubjectLK
                         If itm.ID = Subject Then
