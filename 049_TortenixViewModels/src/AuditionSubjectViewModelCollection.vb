@@ -137,6 +137,9 @@ Public Class AuditionSubjectViewModelCollection
         ' A new filtered list is built on every read, so changes made to the returned list are
         ' not kept.
         Dim _availableSubjectLK = SubjectLK
+        If _availableSubjectLK Is Nothing Then
+          Return New List(Of LKSubjectViewModel)
+        End If
 
         Return _availableSubjectLK.Where(Function(x) x.Archive = False).ToList()
       End If
@@ -299,8 +302,8 @@ Public Class AuditionSubjectViewModelCollection
           ' filter it.
           Me.SubjectLK = New List(Of LKSubjectViewModel)
         End If
+        RaisePropertyChanged("SubjectLK")
         RaisePropertyChanged("AvailableSubjectLK")
-        RaisePropertyChanged("Subject_DisplayName")
         RaisePropertyChanged("Subject_DisplayName")
       End If
 
