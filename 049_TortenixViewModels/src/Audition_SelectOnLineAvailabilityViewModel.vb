@@ -702,8 +702,6 @@ Public Class Audition_SelectOnLineAvailabilityViewModel
       Dim ov As Boolean = ActivityLevel.HasValue
       If value = False Then
         ActivityLevel = Nothing
-      Else
-        ActivityLevel = Nothing
       End If
       RaisePropertyChanged("ActivityLevel_IsChecked")
       ' Visibility in Details view depends on ActivityLevel.HasValue, so it is raised together
@@ -788,8 +786,6 @@ Public Class Audition_SelectOnLineAvailabilityViewModel
     Set(value As Boolean)
       Dim ov As Boolean = ActivitySection.HasValue
       If value = False Then
-        ActivitySection = Nothing
-      Else
         ActivitySection = Nothing
       End If
       RaisePropertyChanged("ActivitySection_IsChecked")
