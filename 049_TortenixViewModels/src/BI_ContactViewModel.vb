@@ -923,8 +923,6 @@ Public Class BI_ContactViewModel
 			Dim oldValue = [BusinessType].HasValue
 			If value = False Then
 				[BusinessType] = Nothing
-			Else
-				[BusinessType] = Nothing
 			End If
 			RaisePropertyChanged("BusinessType_IsChecked")
 			' Visible is raised as well because, in grid view, it depends on whether
