@@ -248,7 +248,7 @@ Public Class RectangleShape
 
         Me.ShapeType = ShapeTypeEnum.Rectangle
         Me.RadiusX = RadiusX
-        Me.m_RadiusY = Me.RadiusY
+        Me.m_RadiusY = RadiusX
     End Sub
 
     Public Overloads Sub CloneShape(ByVal ClonedShape As RectangleShape)
