@@ -204,9 +204,9 @@ Public ReadOnly Property DisplayName() As String
 		Dim strDisplayName As String = GetDisplayName()
 		If strDisplayName = "" Then
             If LKViewModel Is Nothing Then
-                ' This path requires ContactViewModel, which the constructor creates only when
-                ' IncludeContact is True.
-                strDisplayName = CoreFunctions.IIf(Of String)(ContactViewModel.ContactName Is Nothing, "", ContactViewModel.ContactName)
+                ' ContactViewModel is created by the constructor only when IncludeContact is True.
+                ' Without it the contact name is treated as empty.
+                strDisplayName = CoreFunctions.IIf(Of String)(ContactViewModel?.ContactName Is Nothing, "", ContactViewModel?.ContactName)
                 ' A new record with no contact name gets a placeholder rather than an empty title.
                 If strDisplayName = "" AndAlso ItemModel IsNot Nothing AndAlso ItemModel.IsAdded Then strDisplayName = "Adding New Record"
             Else
@@ -380,27 +380,28 @@ End Property
         Me.LookupsLoaded = Await Me.LoadLookups()
         BeforeGetItem()
 
-        Dim BookerProxy As New DataProxy.BookerProxy
-        Dim ServerReply As ServerModelReplyContext(Of BookerModel) =
-                Await BookerProxy.GetBookerAsync(ID, IncludeContact, False)
-        If ServerReply.Success Then
-            ' A successful reply with no model is turned into a failure with a not-found error,
-            ' and ItemModel is left as it was.
-            If ServerReply.Model Is Nothing Then
-                ServerReply.ResultInformation = ""
-                ServerReply.Success = False
-                ServerReply.ErrorContext = New ErrorContext($"Booker with ID {ID} not found", "", "")
-            Else
-                ItemModel = ServerReply.Model
-                LoadLinkedTables()
-                AfterGetItem()
-                ' The empty name notifies every property at once. Modified is cleared only after
-                ' this, because refreshed bindings can set the flag.
-                RaisePropertyChanged("")
-                Modified = False 'reset this as Set functions below modify flag
+        Using BookerProxy As New DataProxy.BookerProxy
+            Dim ServerReply As ServerModelReplyContext(Of BookerModel) =
+                    Await BookerProxy.GetBookerAsync(ID, IncludeContact, False)
+            If ServerReply.Success Then
+                ' A successful reply with no model is turned into a failure with a not-found error,
+                ' and ItemModel is left as it was.
+                If ServerReply.Model Is Nothing Then
+                    ServerReply.ResultInformation = ""
+                    ServerReply.Success = False
+                    ServerReply.ErrorContext = New ErrorContext($"Booker with ID {ID} not found", "", "")
+                Else
+                    ItemModel = ServerReply.Model
+                    LoadLinkedTables()
+                    AfterGetItem()
+                    ' The empty name notifies every property at once. Modified is cleared only after
+                    ' this, because refreshed bindings can set the flag.
+                    RaisePropertyChanged("")
+                    Modified = False 'reset this as Set functions below modify flag
+                End If
             End If
-        End If
-        Return ServerReply.ToServerReplyContext
+            Return ServerReply.ToServerReplyContext
+        End Using
     End Function
 
 
@@ -429,34 +430,35 @@ End Property
             StartScreenUpdate("Updating " & DisplayName, 0)
             ServerReply = Await BeforeUpdateUserCode()
             If ServerReply.Success Then
-                Dim BookerProxy As New DataProxy.BookerProxy
+                Using BookerProxy As New DataProxy.BookerProxy
 
-                ' Nothing is sent when the model has no pending add, change or delete, and the
-                ' reply is then the one from BeforeUpdateUserCode.
-                If ItemModel.IsAddedOrModifiedOrDeleted Then
-                    UpdateStages += 1
-                    ServerReply = Await BookerProxy.UpdateBookerAsync(ItemModel, False)
-                    UpdateProgress += 1
+                    ' Nothing is sent when the model has no pending add, change or delete, and the
+                    ' reply is then the one from BeforeUpdateUserCode.
+                    If ItemModel.IsAddedOrModifiedOrDeleted Then
+                        UpdateStages += 1
+                        ServerReply = Await BookerProxy.UpdateBookerAsync(ItemModel, False)
+                        UpdateProgress += 1
 
-                    If ServerReply.Success Then
-                        Dim vmLK As LKBookerViewModelCollection = Nothing
-                        ' The shared list is updated only when the console is showing booker
-                        ' lookups. Otherwise vmLK stays Nothing and only the server sync runs.
-                        If TypeOf EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection Is LKBookerViewModelCollection Then
-                            vmLK = CType(EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection, LKBookerViewModelCollection)
-                        End If
-                        ServerReply = Await AfterUpdateUserCode()
                         If ServerReply.Success Then
-                            Me.Modified = False
-                            ' UpdateLKData branches on the model's WasAdded, WasModified and
-                            ' WasDeleted flags, so it runs before AcceptAllChanges.
-                            Await UpdateLKData(BookerProxy, vmLK)
-                            If vmLK IsNot Nothing Then vmLK.RefreshLookupList()
-                            RaisePropertyChanged("LKViewModel")
-                            ItemModel.AcceptAllChanges()
+                            Dim vmLK As LKBookerViewModelCollection = Nothing
+                            ' The shared list is updated only when the console is showing booker
+                            ' lookups. Otherwise vmLK stays Nothing and only the server sync runs.
+                            If TypeOf EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection Is LKBookerViewModelCollection Then
+                                vmLK = CType(EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection, LKBookerViewModelCollection)
+                            End If
+                            ServerReply = Await AfterUpdateUserCode()
+                            If ServerReply.Success Then
+                                Me.Modified = False
+                                ' UpdateLKData branches on the model's WasAdded, WasModified and
+                                ' WasDeleted flags, so it runs before AcceptAllChanges.
+                                Await UpdateLKData(BookerProxy, vmLK)
+                                If vmLK IsNot Nothing Then vmLK.RefreshLookupList()
+                                RaisePropertyChanged("LKViewModel")
+                                ItemModel.AcceptAllChanges()
+                            End If
                         End If
                     End If
-                End If
+                End Using
             End If
 
             ' This runs whenever StartScreenUpdate ran, whatever the later steps returned.
@@ -507,8 +509,10 @@ End Property
                             LKBookerViewModelCollection.vmLK.Where(Function(lk) lk.ID = Me.Booker).FirstOrDefault
                 ' The list entry is removed locally before the server sync delete is sent, so the
                 ' lookup list drops the record even if that call fails.
-                OldLKBookerModel = LKBookerViewModel.LKBookerModel
-                LKBookerViewModelCollection.vmLK.Remove(LKBookerViewModel)
+                If LKBookerViewModel IsNot Nothing Then
+                    OldLKBookerModel = LKBookerViewModel.LKBookerModel
+                    LKBookerViewModelCollection.vmLK.Remove(LKBookerViewModel)
+                End If
             End If
             Await BookerProxy.DeleteBookerToSyncAsync(True, Me.Booker, False)
         End If
