@@ -17,9 +17,9 @@ Partial Public Class CardScheduleLineViewModel
   ''' </summary>
   Async Function EnsureCardTransactionManual_CardTransactionLKLoaded() As Task
 
-    ' If CardTransactionManual has no value, the <> comparison gives Nothing, which If treats as
-    ' False, so an existing cached entry is kept.
-    If Me.m_CardTransactionManual_CardTransactionLK Is Nothing OrElse Me.m_CardTransactionManual_CardTransactionLK.ID <> Me.CardTransactionManual Then
+    ' If CardTransactionManual has no value, the lookup is skipped, so an existing cached entry is
+    ' kept.
+    If Me.CardTransactionManual.HasValue AndAlso (Me.m_CardTransactionManual_CardTransactionLK Is Nothing OrElse Me.m_CardTransactionManual_CardTransactionLK.ID <> Me.CardTransactionManual) Then
       Dim client As New DataProxy.CardTransactionProxy
       Dim reply = Await client.CardTransactionLookupItemAsync(Me.CardTransactionManual.Value, False)
       ' On failure the cache stays unchanged and no change events are raised, so the next call
@@ -51,7 +51,7 @@ Partial Public Class CardScheduleLineViewModel
   ''' </summary>
   Async Function EnsureCardTransactionNoticeEmail_ContactActivityItemLKLoaded() As Task
 
-    If Me.m_CardTransactionNoticeEmail_ContactActivityItemLK Is Nothing OrElse Me.m_CardTransactionNoticeEmail_ContactActivityItemLK.ID <> Me.CardTransactionNoticeEmail Then
+    If Me.CardTransactionNoticeEmail.HasValue AndAlso (Me.m_CardTransactionNoticeEmail_ContactActivityItemLK Is Nothing OrElse Me.m_CardTransactionNoticeEmail_ContactActivityItemLK.ID <> Me.CardTransactionNoticeEmail) Then
       Dim client As New DataProxy.ContactActivityItemProxy
       Dim reply = Await client.ContactActivityItemLookupItemAsync(Me.CardTransactionNoticeEmail.Value, False)
       If reply.Success = False Then
@@ -79,7 +79,7 @@ Partial Public Class CardScheduleLineViewModel
   ''' </summary>
   Async Function EnsureCardTransaction1FailedEmail_ContactActivityItemLKLoaded() As Task
 
-    If Me.m_CardTransaction1FailedEmail_ContactActivityItemLK Is Nothing OrElse Me.m_CardTransaction1FailedEmail_ContactActivityItemLK.ID <> Me.CardTransaction1FailedEmail Then
+    If Me.CardTransaction1FailedEmail.HasValue AndAlso (Me.m_CardTransaction1FailedEmail_ContactActivityItemLK Is Nothing OrElse Me.m_CardTransaction1FailedEmail_ContactActivityItemLK.ID <> Me.CardTransaction1FailedEmail) Then
       Dim client As New DataProxy.ContactActivityItemProxy
       Dim reply = Await client.ContactActivityItemLookupItemAsync(Me.CardTransaction1FailedEmail.Value, False)
       If reply.Success = False Then
@@ -108,7 +108,7 @@ Partial Public Class CardScheduleLineViewModel
   ''' </summary>
   Async Function EnsureCardTransaction2FailedEmail_ContactActivityItemLKLoaded() As Task
 
-    If Me.m_CardTransaction2FailedEmail_ContactActivityItemLK Is Nothing OrElse Me.m_CardTransaction2FailedEmail_ContactActivityItemLK.ID <> Me.CardTransaction2FailedEmail Then
+    If Me.CardTransaction2FailedEmail.HasValue AndAlso (Me.m_CardTransaction2FailedEmail_ContactActivityItemLK Is Nothing OrElse Me.m_CardTransaction2FailedEmail_ContactActivityItemLK.ID <> Me.CardTransaction2FailedEmail) Then
       Dim client As New DataProxy.ContactActivityItemProxy
       Dim reply = Await client.ContactActivityItemLookupItemAsync(Me.CardTransaction2FailedEmail.Value, False)
       If reply.Success = False Then
