@@ -134,10 +134,10 @@ Public Class CardScheduleViewModelCollection
 
         Dim ListModelOutbound As New List(Of syncCardScheduleModel)
         Dim ListModelIDsToDelete As New List(Of Guid)
-        ' An item whose lookup has ModifyProperties goes to the sync update, even if it is
-        ' deleted; otherwise only deleted items reach the sync delete list.
+        ' An item whose lookup has ModifyProperties goes to the sync update unless it is
+        ' deleted; deleted items reach the sync delete list.
         For Each Item As CardScheduleViewModel In vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
-            If Item.LKCardScheduleViewModel IsNot Nothing AndAlso Item.LKCardScheduleViewModel.ModifyProperties = True Then
+            If Item.LKCardScheduleViewModel IsNot Nothing AndAlso Item.LKCardScheduleViewModel.ModifyProperties = True AndAlso Item.ItemModelBase.IsDeleted = False Then
                 Dim mObj As New syncCardScheduleModel
                 With mObj
                     .CardSchedule = Item.CardSchedule
