@@ -61,7 +61,7 @@ Partial Public Class CardTransactionViewModel
  <DebuggerStepThrough()>
  Public Async Function EnsureParentCardTransaction_CardTransactionLKLoaded() As Task
   ' Same cache rule, keyed on ParentCardTransaction.
-  If m_ParentCardTransaction_CardTransactionLK Is Nothing OrElse m_ParentCardTransaction_CardTransactionLK.ID <> Me.ParentCardTransaction Then
+  If Me.ParentCardTransaction.HasValue AndAlso (m_ParentCardTransaction_CardTransactionLK Is Nothing OrElse m_ParentCardTransaction_CardTransactionLK.ID <> Me.ParentCardTransaction) Then
    Dim proxy As New CardTransactionProxy()
    Dim reply As ServerLKModelReplyContext(Of LKCardTransactionModel) = Await proxy.CardTransactionLookupItemAsync(Me.ParentCardTransaction.Value, False)
    If reply.Success = False Then
