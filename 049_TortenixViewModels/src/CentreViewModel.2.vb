@@ -20,6 +20,7 @@ Implements IContactTypeViewModel
                 ' runs only after Area changes or nothing is cached, so repeated reads from
                 ' bindings avoid walking the list.
                 If m_Area_AreaLK Is Nothing OrElse m_Area_AreaLK.ID <> Area Then
+                    m_Area_AreaLK = Nothing
                     For Each Item As LKAreaViewModel In AreaLK
                         If Item.ID = Area Then
                             m_Area_AreaLK = Item
@@ -144,6 +145,7 @@ Implements IContactTypeViewModel
                 ' different teacher, so every Manager_ detail below can read this property without
                 ' repeated scans.
                 If m_Manager_TeacherLK Is Nothing OrElse m_Manager_TeacherLK.ID <> Manager Then
+                    m_Manager_TeacherLK = Nothing
                     For Each Item As LKTeacherViewModel In TeacherLK
                         If Item.ID = Manager Then
                             m_Manager_TeacherLK = Item
