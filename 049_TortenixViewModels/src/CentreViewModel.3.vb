@@ -397,7 +397,7 @@ Partial Public Class CentreViewModel
         Get
             ' The designer shows the flag as unset.
             If Tortenix.Core.ViewModels.Bootstrapper.isDesignMode Then Return False
-            Return Manager_TeacherLK?.VisionModerator
+            Return If(Manager_TeacherLK?.VisionModerator, False)
         End Get
     End Property
 
@@ -443,7 +443,7 @@ Partial Public Class CentreViewModel
     Public ReadOnly Property Manager_VisionAdministrator() As Boolean
         Get
             If Tortenix.Core.ViewModels.Bootstrapper.isDesignMode Then Return False
-            Return Manager_TeacherLK?.VisionAdministrator
+            Return If(Manager_TeacherLK?.VisionAdministrator, False)
         End Get
     End Property
 
