@@ -396,7 +396,7 @@ Partial Public Class CentreViewModel
       Dim Value As String = GetDisplayName()
       If Value = "" Then
         If LKViewModel Is Nothing Then
-          Value = CoreFunctions.IIf(ContactViewModel.ContactName Is Nothing, "", ContactViewModel.ContactName)
+          If ContactViewModel IsNot Nothing AndAlso ContactViewModel.ContactName IsNot Nothing Then Value = ContactViewModel.ContactName
 
           ' A new record with no name yet shows a placeholder caption instead of an empty title.
           If Value = "" AndAlso ItemModel IsNot Nothing AndAlso ItemModel.IsAdded Then Return "Adding New Record"
