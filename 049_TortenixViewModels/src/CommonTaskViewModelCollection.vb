@@ -13,6 +13,8 @@ Public Class CommonTaskViewModelCollection
     ''' </summary>
     Dim DoGetList As Boolean = False
 
+    Private LoopGeneration As Integer = 0
+
 #Region "Constructor"
     Public Sub New(ByVal TaskType As String, ByVal TaskTypeDescription As String, ByVal CountAction As Func(Of CommonTaskViewModelCollection, Task(Of ServerReplyContext)), ByVal ListAction As Func(Of CommonTaskViewModelCollection, Task(Of ServerReplyContext)), ByVal ProcessAction As Func(Of CommonTaskViewModel, Task(Of ServerReplyContext)), ByVal HelpText As String)
         Me.TaskType = TaskType
@@ -167,13 +169,14 @@ Public Class CommonTaskViewModelCollection
 
 #Region "Refresh"
     ''' <summary>
-    ''' Each call sets the flag and starts a new background loop, so a second call while one is
-    ''' running leaves two loops polling. The loop fetches first and then waits 30 seconds.
+    ''' Each call sets the flag and starts a new background loop; any earlier loop ends after its
+    ''' current wait. The loop fetches first and then waits 30 seconds.
     ''' </summary>
     Public Sub StartTaskGetList()
         DoGetList = True
+        Dim gen As Integer = Threading.Interlocked.Increment(LoopGeneration)
         Task.Run(Async Function()
-                     Do While (DoGetList)
+                     Do While (DoGetList AndAlso gen = Threading.Volatile.Read(LoopGeneration))
                          Await GetList()
                          Await Task.Delay(30000)
                      Loop
