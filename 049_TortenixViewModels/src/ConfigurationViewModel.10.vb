@@ -40,8 +40,8 @@ Partial Public Class ConfigurationViewModel
                 End If
 
                 ' Uppercase GUID text, which Guid.Parse below reads back into the customer record.
-                Me.APIKey1 = Guid.NewGuid().ToString.ToUpper()
-                Me.APIKey2 = Guid.NewGuid().ToString.ToUpper()
+                Dim newAPIKey1 As String = Guid.NewGuid().ToString.ToUpper()
+                Dim newAPIKey2 As String = Guid.NewGuid().ToString.ToUpper()
 
                 '
                 ' Re-fetch and update on API Key change so other servers and cache up to date
@@ -51,13 +51,15 @@ Partial Public Class ConfigurationViewModel
                 If Not msg1.Success Then
                     DisplayErrorMessage("Get Customer Record", msg1.ErrorContext, Nothing)
                 Else
-                    msg1.Model.APIKey1 = Guid.Parse(Me.APIKey1)
-                    msg1.Model.APIKey2 = Guid.Parse(Me.APIKey2)
+                    msg1.Model.APIKey1 = Guid.Parse(newAPIKey1)
+                    msg1.Model.APIKey2 = Guid.Parse(newAPIKey2)
                     msg1.Model.MarkAsModified()
                     Dim msg2 As ServerReplyContext = Await cp1.UpdateCustomerAsync(msg1.Model, True)
                     If Not msg2.Success Then
                         DisplayErrorMessage("Update API Keys", msg2.ErrorContext, Nothing)
                     Else
+                        Me.APIKey1 = newAPIKey1
+                        Me.APIKey2 = newAPIKey2
 
                         ' Also must update the API cache on the connection servers (Surrogate Key to API Key)
                         Dim cmp As ConnectionManagerProxy = New ConnectionManagerProxy()
