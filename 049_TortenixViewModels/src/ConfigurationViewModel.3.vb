@@ -798,7 +798,6 @@ Partial Public Class ConfigurationViewModel
             If value = False Then
                 EmailTemplateCardExpired = New Guid?
             Else
-                EmailTemplateCardExpired = New Guid?
             End If
             ' In read-only mode, visibility depends on HasValue. Both notifications are raised
             ' here after the template value has been assigned.
