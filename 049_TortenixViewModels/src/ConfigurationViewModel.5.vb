@@ -117,7 +117,6 @@ Partial Public Class ConfigurationViewModel
       If Not value Then
         EmailTemplateRefundSuccess = Nothing
       Else
-        EmailTemplateRefundSuccess = Nothing
       End If
       RaisePropertyChanged("EmailTemplateRefundSuccess_IsChecked")
       ' In Entry mode visibility depends on whether a template is set, so _Visible is announced
@@ -207,7 +206,6 @@ Partial Public Class ConfigurationViewModel
       If Not value Then
         EmailTemplateNewOrganisationDebtor = Nothing
       Else
-        EmailTemplateNewOrganisationDebtor = Nothing
       End If
       RaisePropertyChanged("EmailTemplateNewOrganisationDebtor_IsChecked")
       RaisePropertyChanged("EmailTemplateNewOrganisationDebtor_Visible")
@@ -291,7 +289,6 @@ Partial Public Class ConfigurationViewModel
       If Not value Then
         EmailTemplateFailedPaymentScheduleCancelled = Nothing
       Else
-        EmailTemplateFailedPaymentScheduleCancelled = Nothing
       End If
       RaisePropertyChanged("EmailTemplateFailedPaymentScheduleCancelled_IsChecked")
       RaisePropertyChanged("EmailTemplateFailedPaymentScheduleCancelled_Visible")
