@@ -23,7 +23,7 @@ Partial Public Class ConfigurationViewModel
             ' With no culture code, the name is blank. CultureName_Visible hides it in that case.
             If CultureCode = "" Then Return ""
             ' This only searches cultures for the current CountryCode.
-            Return CultureDefList.Where(Function(x) x.CultureCode = CultureCode).FirstOrDefault.CultureName
+            Return If(CultureDefList.Where(Function(x) x.CultureCode = CultureCode).FirstOrDefault?.CultureName, "")
         End Get
     End Property
     Public ReadOnly Property CultureName_Visible As Boolean
