@@ -628,7 +628,7 @@ Public Class ConsoleViewModel
                         Return EnsembleViewModel.CurrentUser.ContactModel.LastName.ToUpper.Substring(0, 1)
                     Else
                         Return EnsembleViewModel.CurrentUser.ContactModel.FirstName.ToUpper.Substring(0, 1) &
-                                EnsembleViewModel.CurrentUser.ContactModel.LastName.ToUpper.Substring(0, 1)
+                                If(EnsembleViewModel.CurrentUser.ContactModel.LastName = "", "", EnsembleViewModel.CurrentUser.ContactModel.LastName.ToUpper.Substring(0, 1))
                     End If
                 End If
             Else
@@ -639,7 +639,7 @@ Public Class ConsoleViewModel
                     Return ZendevioContactViewModelCollection.CurrentListViewModel.Surname.ToUpper.Substring(0, 1)
                 Else
                     Return ZendevioContactViewModelCollection.CurrentListViewModel.GivenName.ToUpper.Substring(0, 1) &
-                            ZendevioContactViewModelCollection.CurrentListViewModel.Surname.ToUpper.Substring(0, 1)
+                            If(ZendevioContactViewModelCollection.CurrentListViewModel.Surname = "", "", ZendevioContactViewModelCollection.CurrentListViewModel.Surname.ToUpper.Substring(0, 1))
                 End If
             End If
         End Get
@@ -1699,7 +1699,11 @@ Public Class ConsoleViewModel
                                  Dim WelcomeImage As String = URI.Segments(3)
 
                                  ' Matching is on the exact file name, case included.
-                                 If WelcomeImageList.Any(Function(x) x = WelcomeImage) Then
+                                 Dim AlreadyListed As Boolean
+                                 SyncLock WelcomeImageList
+                                     AlreadyListed = WelcomeImageList.Any(Function(x) x = WelcomeImage)
+                                 End SyncLock
+                                 If AlreadyListed Then
                                      'Already downloaded
                                      Continue For
                                  End If
@@ -1722,7 +1726,9 @@ Public Class ConsoleViewModel
                                                                           If e.Error IsNot Nothing Then
                                                                               EnsembleViewModel.LogError(e.Error, "GetNextWelcomeImage", "Download of " & WelcomeImage)
                                                                           Else
-                                                                              WelcomeImageList.Add(WelcomeImage)
+                                                                              SyncLock WelcomeImageList
+                                                                                  WelcomeImageList.Add(WelcomeImage)
+                                                                              End SyncLock
                                                                           End If
 
                                                                       End Sub
@@ -1739,31 +1745,33 @@ Public Class ConsoleViewModel
         ' was reset to MinValue, or when the last read is older than 2 minutes. Otherwise the same
         ' index is reopened. Reads at 0, 90 and 200 seconds show one image twice, then a fresh
         ' pick, which may land on the same index again.
-        If WelcomeImageList.Count > 0 Then
-            'We have some images to display
-            If LastHomeDisplay = DateTime.MinValue OrElse LastHomeDisplay.AddMinutes(2) < DateTime.Now Then
-                'Get a random next number image
-                Dim rndGenerator As New Random
-                CurrentWelcomeImage = rndGenerator.Next(0, WelcomeImageList.Count)
-            End If
+        SyncLock WelcomeImageList
+            If WelcomeImageList.Count > 0 Then
+                'We have some images to display
+                If LastHomeDisplay = DateTime.MinValue OrElse LastHomeDisplay.AddMinutes(2) < DateTime.Now Then
+                    'Get a random next number image
+                    Dim rndGenerator As New Random
+                    CurrentWelcomeImage = rndGenerator.Next(0, WelcomeImageList.Count)
+                End If
 
-            ' Every read restarts the 2-minute window, so frequent reads keep showing the same
-            ' image.
-            LastHomeDisplay = DateTime.Now
-            Try
+                ' Every read restarts the 2-minute window, so frequent reads keep showing the same
+                ' image.
+                LastHomeDisplay = DateTime.Now
+                Try
 
-                ' A new stream is returned on every read, and the caller owns it. Any failure to
-                ' open the file, such as a file removed since the list was built, falls back to
-                ' the embedded default image.
-                Return File.OpenRead(Path.Combine(WelcomeImagesFolder, WelcomeImageList(CurrentWelcomeImage)))
-            Catch ex As Exception
+                    ' A new stream is returned on every read, and the caller owns it. Any failure to
+                    ' open the file, such as a file removed since the list was built, falls back to
+                    ' the embedded default image.
+                    Return File.OpenRead(Path.Combine(WelcomeImagesFolder, WelcomeImageList(CurrentWelcomeImage)))
+                Catch ex As Exception
+                    Return Assembly.GetManifestResourceStream(Assembly.GetName.Name & ".ProductWelcomeDefault.png")
+                End Try
+
+            Else
+                LastHomeDisplay = DateTime.Now
                 Return Assembly.GetManifestResourceStream(Assembly.GetName.Name & ".ProductWelcomeDefault.png")
-            End Try
-
-        Else
-            LastHomeDisplay = DateTime.Now
-            Return Assembly.GetManifestResourceStream(Assembly.GetName.Name & ".ProductWelcomeDefault.png")
-        End If
+            End If
+        End SyncLock
 
     End Function
 
@@ -1920,7 +1928,6 @@ Public Class ConsoleViewModel
 
             Case "ShowNews", "HideNews"
                 ShowNewsPanel = Not ShowNewsPanel
-                AddNotification(TortenixCoreEnums.NotificationTypeEnum.Information, "Test " & ListNotificationsUnchecked.Count, "")
 
             Case "HideLookup"
                 ShowLookup = False
@@ -2024,7 +2031,9 @@ Public Class ConsoleViewModel
                 ' The session is ended before the database is closed. The application closes only
                 ' when CloseDatabase succeeds, and OKToCloseSoftware is set before CloseAction
                 ' runs, so the close path can see that closing is allowed.
-                CollectionDisplayContainerViewModel.EndSession()
+                If CollectionDisplayContainerViewModel IsNot Nothing Then
+                    CollectionDisplayContainerViewModel.EndSession()
+                End If
                 If DatabaseManagerViewModel.CloseDatabase() Then
                     DatabaseIsOpen = False
                     OKToCloseSoftware = True
