@@ -344,7 +344,7 @@ Public Class ContactActivityAttachmentViewModel
                             Result = "Attachment"
 
                         Case "I"
-                            Result = "Unline"
+                            Result = "Inline"
 
                         Case Else
                             Result = ""
