@@ -130,13 +130,14 @@ Public Class ContactActivityAttachmentViewModelCollection
     End Function
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        ' FirstOrDefault gives Nothing when no item has this ID, and the next line dereferences
-        ' the result.
+        ' FirstOrDefault gives Nothing when no item has this ID, and then nothing is raised.
         Dim tmp = (From List In vmList Where List.ID = ID).FirstOrDefault
 
         ' An empty property name tells INotifyPropertyChanged listeners that every property of the
         ' item changed.
-        tmp.RaisePropertyChanged(String.Empty)
+        If tmp IsNot Nothing Then
+            tmp.RaisePropertyChanged(String.Empty)
+        End If
 
     End Sub
 
