@@ -879,12 +879,17 @@ Partial Public Class ContactActivityEventViewModel
     ' Added or modified records are sent to the sync store, and deleted ones are removed from it.
     ' Records in any other state send nothing.
     If Me.ItemModel.WasAddedOrModified Then
+      Dim addInfo As String = Me.ItemModel.AdditionalInfo
+      If Not Me.ItemModel.AdditionalInfo_Read AndAlso Not Me.ItemModel.AdditionalInfo_Modified Then
+        Dim infoReply = Await ContactActivityEventProxy.GetContactActivityEventAdditionalInfoAsync(Me.ContactActivityEvent, False)
+        If infoReply.Success Then addInfo = infoReply.ReplyObject
+      End If
       Dim sm = New syncContactActivityEventModel With {
       .ContactActivityEvent = Me.ContactActivityEvent,
       .EventType = Me.EventType,
       .EventDateTime = Me.EventDateTime,
       .Email = Me.Email,
-      .AdditionalInfo = Me.AdditionalInfo,
+      .AdditionalInfo = addInfo,
       .IPAddress = Me.IPAddress,
       .DeviceType = Me.DeviceType,
       .ContactActivityItem = Me.ContactActivityItem
