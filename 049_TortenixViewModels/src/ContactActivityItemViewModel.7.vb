@@ -36,7 +36,7 @@ Partial Public Class ContactActivityItemViewModel
     ''' Same caching rule as the contact lookup, keyed on Recipient instead of ContactID.
     ''' </summary>
     Public Async Function EnsureRecipient_ContactLKLoaded() As Task
-        If Me.m_Recipient_ContactLK Is Nothing OrElse Me.m_Recipient_ContactLK.ID <> Me.Recipient Then
+        If Me.Recipient.HasValue AndAlso (Me.m_Recipient_ContactLK Is Nothing OrElse Me.m_Recipient_ContactLK.ID <> Me.Recipient) Then
             Dim proxy = New ContactProxy
             Dim reply = Await proxy.ContactLookupItemAsync(Me.Recipient.Value, False)
             If reply.Success Then
