@@ -681,7 +681,6 @@ Partial Public Class ContactActivityItemViewModel
             If Not (value) Then
                 LinkID = Nothing
             Else
-                LinkID = Nothing
             End If
             RaisePropertyChanged("LinkID_IsChecked")
             ' LinkID_Visible depends on LinkID being null in read-only mode, so it is re-raised
