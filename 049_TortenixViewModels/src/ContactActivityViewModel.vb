@@ -1985,6 +1985,7 @@ Partial Public Class ContactActivityViewModel
             ' The cached lookup is reused while its ID equals UserID. Otherwise the list is
             ' scanned in order and the first entry with a matching ID is taken.
             If m_UserID_UserLK Is Nothing OrElse m_UserID_UserLK.ID <> UserID Then
+                m_UserID_UserLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each vm In ParentCollection.UserLK
                         If vm.ID = UserID Then
@@ -3206,6 +3207,45 @@ Partial Public Class ContactActivityViewModel
         ' An added or modified record sends a full copy, a deleted one sends only its key, and
         ' an unchanged one sends nothing.
         If ItemModel.WasAddedOrModified() Then
+            ' Fields that were never loaded or edited are fetched first, so the copy holds
+            ' their stored text rather than the unloaded value.
+            If ItemModel.ObjectState <> ObjectStateEnum.Added Then
+                If Not ItemModel.CCMail_Read AndAlso Not ItemModel.CCMail_Modified Then
+                    Dim LoadReply = Await ContactActivityProxy.GetContactActivityCCMailAsync(ContactActivity, False)
+                    If LoadReply.Success Then
+                        ItemModel.CCMail = LoadReply.ReplyObject
+                        ItemModel.CCMail_Read = True
+                    End If
+                End If
+                If Not ItemModel.BCCMail_Read AndAlso Not ItemModel.BCCMail_Modified Then
+                    Dim LoadReply = Await ContactActivityProxy.GetContactActivityBCCMailAsync(ContactActivity, False)
+                    If LoadReply.Success Then
+                        ItemModel.BCCMail = LoadReply.ReplyObject
+                        ItemModel.BCCMail_Read = True
+                    End If
+                End If
+                If Not ItemModel.PlainContent_Read AndAlso Not ItemModel.PlainContent_Modified Then
+                    Dim LoadReply = Await ContactActivityProxy.GetContactActivityPlainContentAsync(ContactActivity, False)
+                    If LoadReply.Success Then
+                        ItemModel.PlainContent = LoadReply.ReplyObject
+                        ItemModel.PlainContent_Read = True
+                    End If
+                End If
+                If Not ItemModel.HTMLContent_Read AndAlso Not ItemModel.HTMLContent_Modified Then
+                    Dim LoadReply = Await ContactActivityProxy.GetContactActivityHTMLContentAsync(ContactActivity, False)
+                    If LoadReply.Success Then
+                        ItemModel.HTMLContent = LoadReply.ReplyObject
+                        ItemModel.HTMLContent_Read = True
+                    End If
+                End If
+                If Not ItemModel.SubstitutionTags_Read AndAlso Not ItemModel.SubstitutionTags_Modified Then
+                    Dim LoadReply = Await ContactActivityProxy.GetContactActivitySubstitutionTagsAsync(ContactActivity, False)
+                    If LoadReply.Success Then
+                        ItemModel.SubstitutionTags = LoadReply.ReplyObject
+                        ItemModel.SubstitutionTags_Read = True
+                    End If
+                End If
+            End If
             Dim mdl As New syncContactActivityModel()
 
 
@@ -3215,9 +3255,9 @@ Partial Public Class ContactActivityViewModel
             mdl.DateStamp = DateStamp
             mdl.ScheduledTime = ScheduledTime
             mdl.Completed = Completed
-            ' .Value requires ContactActivityType to be set. Once set, it cannot be cleared
+            ' The type is copied only when it is set. Once set, it cannot be cleared
             ' through its setter.
-            mdl.ContactActivityType = ContactActivityType.Value
+            If ContactActivityType.HasValue Then mdl.ContactActivityType = ContactActivityType.Value
             mdl.CCMail = CCMail
             mdl.BCCMail = BCCMail
             mdl.PlainContent = PlainContent
