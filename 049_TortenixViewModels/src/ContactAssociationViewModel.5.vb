@@ -527,6 +527,7 @@ Partial Public Class ContactAssociationViewModel
 
                     'Are we already pointing at the correct record?
                     If m_JobRole_JobRoleLK Is Nothing OrElse m_JobRole_JobRoleLK.ID <> JobRole Then
+                        m_JobRole_JobRoleLK = Nothing
                         ' Find the record in the collection.
                         If ParentCollection IsNot Nothing Then
                             ' The first row whose ID matches is cached and the scan stops there,
@@ -760,6 +761,7 @@ Partial Public Class ContactAssociationViewModel
 
                     'Are we already pointing at the correct record?
                     If m_Persona_PersonaLK Is Nothing OrElse m_Persona_PersonaLK.ID <> Persona Then
+                        m_Persona_PersonaLK = Nothing
                         ' Find the record in the collection.
                         If ParentCollection IsNot Nothing Then
                             For Each ParentRow In ParentCollection.PersonaLK
