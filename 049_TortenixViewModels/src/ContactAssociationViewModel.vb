@@ -291,7 +291,7 @@ Partial Public Class ContactAssociationViewModel
             Else
                 ' With no available roles a message is shown and JobRole stays unset, so the
                 ' getter keeps returning False after the user ticks the box.
-                If AvailableJobRoleLK.Count = 0 Then
+                If AvailableJobRoleLK Is Nothing OrElse AvailableJobRoleLK.Count = 0 Then
                     BaseViewModel.DisplayMessage("Select " & JobRole_Label, "No 'Job Roles' found. Please close this form and define at least one 'Job Role' in order to select this option")
                 Else
                     JobRole_JobRoleLK = AvailableJobRoleLK(0)
@@ -507,7 +507,7 @@ Partial Public Class ContactAssociationViewModel
             If Not value Then
                 Persona = Nothing
             Else
-                If AvailablePersonaLK.Count = 0 Then
+                If AvailablePersonaLK Is Nothing OrElse AvailablePersonaLK.Count = 0 Then
                     BaseViewModel.DisplayMessage("Select " & Persona_Label, "No 'Personas' found. Please close this form and define at least one 'Persona' in order to select this option")
                 Else
                     Persona_PersonaLK = AvailablePersonaLK(0)
