@@ -332,9 +332,9 @@ Public Class ContactAssociationViewModelCollection
         Dim DeletedList As New List(Of Guid)
         For Each item In Me.vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
             ' Only items whose lookup view model reports ModifyProperties go to the sync update.
-            ' Because of the ElseIf, a deleted item that also has ModifyProperties goes to the
-            ' update list, not DeletedList. Items matching neither branch skip the sync calls.
-            If item.LKContactAssociationViewModel IsNot Nothing AndAlso item.LKContactAssociationViewModel.ModifyProperties Then
+            ' A deleted item always goes to DeletedList, even when it also has ModifyProperties.
+            ' Items matching neither branch skip the sync calls.
+            If item.LKContactAssociationViewModel IsNot Nothing AndAlso item.LKContactAssociationViewModel.ModifyProperties AndAlso Not item.ItemModelBase.IsDeleted Then
                 Dim model As New syncContactAssociationModel With {.ContactAssociation = item.ContactAssociation, .ContactID = item.ContactID, .ChildContactID = item.ChildContactID, .JobRole = item.JobRole, .IsPrimaryContact = item.IsPrimaryContact, .JobTitle = item.JobTitle, .Persona = item.Persona, .Tags = item.Tags}
                 models.Add(model)
             ElseIf item.ItemModelBase.IsDeleted Then
@@ -452,12 +452,13 @@ Public Class ContactAssociationViewModelCollection
                     If lsr.Success = False Then
                         DisplayErrorMessage("Error Loading ContactTag Lookup", lsr.ErrorContext.ToString)
                     Else
-                        ContactTagLK = New List(Of LKContactTagViewModel)
+                        Dim lvmContactTagLK As New List(Of LKContactTagViewModel)
                         For Each mdl In lsr.ModelList
                             Dim vm As New LKContactTagViewModel
                             vm.LKContactTagModel = mdl
-                            ContactTagLK.Add(vm)
+                            lvmContactTagLK.Add(vm)
                         Next
+                        ContactTagLK = lvmContactTagLK
                         RaisePropertyChanged(NameOf(ContactTagLK))
                     End If
                 End If
