@@ -2037,6 +2037,7 @@ Public Class ContactConsentViewModel
       ' already returned when the list to be scanned is missing, so both loops below always have a
       ' list to walk.
       If m_ConsentQuestion_ConsentQuestionLK Is Nothing OrElse m_ConsentQuestion_ConsentQuestionLK.ID <> ConsentQuestion Then
+        m_ConsentQuestion_ConsentQuestionLK = Nothing
         If ParentCollection Is Nothing = False Then
           For Each lk In ParentCollection.ConsentQuestionLK
             If lk.ID = ConsentQuestion Then
