@@ -187,10 +187,12 @@ Public Class ContactConsentViewModelCollection
 #Region "Overrides"
 #Region "Data Loading"
     Public Async Function GetItem(ByVal ID As Guid) As Task(Of ServerReplyContext)
-        Dim ContactConsentProxy As New ContactConsentProxy
         Dim MyTask As Task(Of ServerModelReplyContext(Of ContactConsentModel))
-        MyTask = ContactConsentProxy.GetContactConsentAsync(ID, False)
-        Dim ServerReply As ServerModelReplyContext(Of ContactConsentModel) = Await MyTask
+        Dim ServerReply As ServerModelReplyContext(Of ContactConsentModel)
+        Using ContactConsentProxy As New ContactConsentProxy
+            MyTask = ContactConsentProxy.GetContactConsentAsync(ID, False)
+            ServerReply = Await MyTask
+        End Using
         If ServerReply.Success Then
             If ServerReply.Model IsNot Nothing Then
                 vmList.Clear()
@@ -209,10 +211,12 @@ Public Class ContactConsentViewModelCollection
         Return ServerReply
     End Function
     Public Async Function GetItemsByConsentQuestion(ByVal ConsentQuestion As Guid) As Task(Of ServerModelListReplyContext(Of ContactConsentModel))
-        Dim ContactConsentProxy As New ContactConsentProxy
         Dim MyTask As Task(Of ServerModelListReplyContext(Of ContactConsentModel))
-        MyTask = ContactConsentProxy.GetContactConsentByConsentQuestionAsync(ConsentQuestion, False)
-        Dim ServerReply As ServerModelListReplyContext(Of ContactConsentModel) = Await MyTask
+        Dim ServerReply As ServerModelListReplyContext(Of ContactConsentModel)
+        Using ContactConsentProxy As New ContactConsentProxy
+            MyTask = ContactConsentProxy.GetContactConsentByConsentQuestionAsync(ConsentQuestion, False)
+            ServerReply = Await MyTask
+        End Using
         ' Lookups are loaded even when the reply failed.
         LoadList(ServerReply)
         If IsDependancyViewModel = False Then
@@ -222,10 +226,12 @@ Public Class ContactConsentViewModelCollection
     End Function
 
     Public Async Function GetItemsByContactID(ByVal ContactID As Guid) As Task(Of ServerModelListReplyContext(Of ContactConsentModel))
-        Dim ContactConsentProxy As New ContactConsentProxy
         Dim MyTask As Task(Of ServerModelListReplyContext(Of ContactConsentModel))
-        MyTask = ContactConsentProxy.GetContactConsentByContactIDAsync(ContactID, False)
-        Dim ServerReply As ServerModelListReplyContext(Of ContactConsentModel) = Await MyTask
+        Dim ServerReply As ServerModelListReplyContext(Of ContactConsentModel)
+        Using ContactConsentProxy As New ContactConsentProxy
+            MyTask = ContactConsentProxy.GetContactConsentByContactIDAsync(ContactID, False)
+            ServerReply = Await MyTask
+        End Using
         LoadList(ServerReply)
         If IsDependancyViewModel = False Then
             LookupsLoaded = Await LoadLookups()
@@ -239,7 +245,7 @@ Public Class ContactConsentViewModelCollection
 #Region "Syncronise Items"
     Public Async Function UpdateListAsync() As Task(Of ServerReplyContext)
         Dim ServerReply As New ServerReplyContext
-        Dim ContactConsentProxy As New ContactConsentProxy
+        Using ContactConsentProxy As New ContactConsentProxy
 
         Dim MyModelListToSync As New List(Of syncContactConsentModel)
         Dim MyModelIDListToSync As New List(Of Guid)
@@ -301,6 +307,7 @@ Public Class ContactConsentViewModelCollection
                 ParentRecordCardViewModel.UpdateProgress += 1
             End If
         End If
+        End Using
 
         Return ServerReply
 
@@ -319,8 +326,10 @@ Public Class ContactConsentViewModelCollection
             ' A dependent collection loads nothing, because its lookups come from ParentViewModel.
             Return True
         End If
-        Dim ConsentQuestionProxy As New ConsentQuestionProxy
-        Dim ConsentQuestionLKReply As ServerLKModelListReplyContext(Of LKConsentQuestionModel) = Await ConsentQuestionProxy.ConsentQuestionLookupAsync("", False)
+        Dim ConsentQuestionLKReply As ServerLKModelListReplyContext(Of LKConsentQuestionModel)
+        Using ConsentQuestionProxy As New ConsentQuestionProxy
+            ConsentQuestionLKReply = Await ConsentQuestionProxy.ConsentQuestionLookupAsync("", False)
+        End Using
 
         Dim MyLK As New List(Of LKConsentQuestionViewModel)
         If ConsentQuestionLKReply.Success Then
