@@ -23,7 +23,10 @@ Partial Public Class ContactViewModel
 
             If Me.UserViewModel.Modified Then
                 'Always save the UserMOdel before the ContactModel
-                Await Me.UserViewModel.Save()
+                Dim UserSaveResult = Await Me.UserViewModel.Save()
+                If Not UserSaveResult.Success Then
+                    Return UserSaveResult
+                End If
 
                 ' An invite needs either email address. It is only sent after a successful save in
                 ' this pass.
