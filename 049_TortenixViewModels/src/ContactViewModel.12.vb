@@ -148,7 +148,8 @@ DoTab:
             Return New CommandReplyContext(True)
 
           Case "AssociateContact"
-            Await LoadContactAssociationLookupsAsync()
+            ' A failed fetch has shown its error and left no collection, so the mode is not entered.
+            If Not (Await LoadContactAssociationLookupsAsync()).Success Then Return New CommandReplyContext(True)
 
             ContactDisplayMode = ContactDisplayModeEnum.AssociateContactMode
             LKContactViewModelCollection = New LKContactViewModelCollection() With

@@ -25,10 +25,12 @@ Partial Public Class ContactViewModel
             ' contact gets the reverse pairing.
             If (Me.Individual) Then
                 Me.ContactAssociationViewModelCollection = New ContactAssociationViewModelCollection With {.ContactAssociationType = ContactAssociationViewModelCollection.ContactAssociationTypeEnum.Child, .ParentRecordCardViewModel = Me}
-                ' The collection is already assigned at this point, so if this fetch fails a later
-                ' call skips the whole block, including LoadLookups and the SelectedAction wiring.
+                ' The collection is already assigned at this point, so if this fetch fails it is
+                ' cleared again, and a later call runs the whole block, including LoadLookups and
+                ' the SelectedAction wiring.
                 Dim parentContactLookupItemProxyReplyContext = Await Me.ContactAssociationViewModelCollection.GetParentContactLookupItems(Me.ID)
                 If Not (parentContactLookupItemProxyReplyContext.Success) Then
+                    Me.ContactAssociationViewModelCollection = Nothing
                     BaseViewModel.DisplayErrorMessage("Get Associations", parentContactLookupItemProxyReplyContext.ErrorContext, Nothing)
                     Return parentContactLookupItemProxyReplyContext.ToServerReplyContext
                 Else
@@ -38,6 +40,7 @@ Partial Public Class ContactViewModel
                 Me.ContactAssociationViewModelCollection = New ContactAssociationViewModelCollection With {.ContactAssociationType = ContactAssociationViewModelCollection.ContactAssociationTypeEnum.Parent, .ParentRecordCardViewModel = Me}
                 Dim childContactLookupItemProxyReplyContext = Await Me.ContactAssociationViewModelCollection.GetChildContactLookupItems(Me.ID)
                 If Not (childContactLookupItemProxyReplyContext.Success) Then
+                    Me.ContactAssociationViewModelCollection = Nothing
                     BaseViewModel.DisplayErrorMessage("Get Associations", childContactLookupItemProxyReplyContext.ErrorContext, Nothing)
                     Return childContactLookupItemProxyReplyContext.ToServerReplyContext
                 Else
