@@ -180,7 +180,7 @@ Public Property BusinessType_IsChecked As Boolean
       Else
           ' Checking the box selects the first business type not archived. If there is none,
           ' a message is shown and no value is assigned, so the checkbox reads back as unchecked.
-          If AvailableBusinessTypeLK.Count = 0 Then
+          If AvailableBusinessTypeLK Is Nothing OrElse AvailableBusinessTypeLK.Count = 0 Then
               BaseViewModel.DisplayMessage("Select " & BusinessType_Label, "No 'Business Types' found. Please close this form and define at least one 'Business Type' in order to select this option")
           Else
               BusinessType_BusinessTypeLK = AvailableBusinessTypeLK(0)            
