@@ -21,6 +21,7 @@ Partial Public Class ContactViewModel
                 ' The cached entry is reused while its ID still equals BusinessType. Otherwise
                 ' the lookup list is searched again.
                 If m_BusinessType_BusinessTypeLK Is Nothing OrElse m_BusinessType_BusinessTypeLK.ID <> BusinessType Then
+                    m_BusinessType_BusinessTypeLK = Nothing
                     For Each LKmatch In BusinessTypeLK
                         If LKmatch.ID = BusinessType Then
                             m_BusinessType_BusinessTypeLK = LKmatch
@@ -429,6 +430,7 @@ Partial Public Class ContactViewModel
                 ' The cached country is reused while its two-letter code matches CountryCode.
                 ' Otherwise the available list is searched again.
                 If m_CountryCode_CountryCodeLK Is Nothing OrElse m_CountryCode_CountryCodeLK.Country2Code <> CountryCode Then
+                    m_CountryCode_CountryCodeLK = Nothing
                     For Each LKmatch In AvailableCountryCodeLK
                         If LKmatch.Country2Code = CountryCode Then
                             m_CountryCode_CountryCodeLK = LKmatch
