@@ -173,8 +173,10 @@ Partial Public Class ContactViewModel
                 ' The entry is removed from the open list before the delete is synced.
                 oldLKContactViewModel = (From LKViewModel As LKContactViewModel In LKContactViewModelCollection.vmLK
                                          Where LKViewModel.ID = ContactID).FirstOrDefault
-                oldLKContactModel = oldLKContactViewModel.LKContactModel
-                LKContactViewModelCollection.vmLK.Remove(oldLKContactViewModel)
+                If oldLKContactViewModel IsNot Nothing Then
+                    oldLKContactModel = oldLKContactViewModel.LKContactModel
+                    LKContactViewModelCollection.vmLK.Remove(oldLKContactViewModel)
+                End If
             End If
 
             Await ContactProxy.DeleteContactToSyncAsync(True, ContactID, False)
