@@ -58,6 +58,7 @@ Partial Public Class DLInvoiceLineViewModel
 
         Case TortenixCoreEnums.CheckVisibilityEnum.CheckHasValue
           If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
+            If ServiceType_DaysWaitingListInvitesOpen = 0 Then Return False
           End If
 
           result = True
