@@ -106,19 +106,19 @@ Partial Public Class DLInvoiceLineViewModel
 
     Public ReadOnly Property InvoiceTransNo_Label As String
         Get
-            Return GetTextString("InvoiceTransNo_Label", "Invoice Date : ")
+            Return GetTextString("InvoiceTransNo_Label", "Invoice No : ")
         End Get
     End Property
 
     Public ReadOnly Property InvoiceTransDate_Label As String
         Get
-            Return GetTextString("InvoiceTransDate_Label", "Invoice No : ")
+            Return GetTextString("InvoiceTransDate_Label", "Invoice Date : ")
         End Get
     End Property
 
     Public ReadOnly Property InvoiceTransValue_Label As String
         Get
-            Return GetTextString("InvoiceTransValue_Label", "Invoice No : ")
+            Return GetTextString("InvoiceTransValue_Label", "Invoice Value : ")
         End Get
     End Property
 
@@ -270,6 +270,7 @@ Partial Public Class DLInvoiceLineViewModel
     End Property
     Public ReadOnly Property OutstandingAmount_Formatted As String
         Get
+            If DLInvoiceViewModel Is Nothing Then Return String.Format("{0:c}", 0)
             Return String.Format("{0:c}", DLInvoiceViewModel.TransValue - DLInvoiceViewModel.PaidValue)
         End Get
     End Property
