@@ -62,6 +62,7 @@ Partial Public Class DLInvoiceLineViewModel
             Else
                 'No Object
                 If m_VATCode_VATCodeLK Is Nothing OrElse m_VATCode_VATCodeLK.ID <> VATCode Then
+                    m_VATCode_VATCodeLK = Nothing
 
                     'Select it
                     If Not ParentCollection Is Nothing Then
@@ -382,6 +383,7 @@ Partial Public Class DLInvoiceLineViewModel
                 Else
                     'No Object
                     If m_Bursary1_BursaryLK Is Nothing OrElse m_Bursary1_BursaryLK.ID <> Bursary1 Then
+                        m_Bursary1_BursaryLK = Nothing
                         'Select it
                         If Not ParentCollection Is Nothing Then
                             For Each _obj As LKBursaryViewModel In ParentCollection.BursaryLK
@@ -438,6 +440,7 @@ Partial Public Class DLInvoiceLineViewModel
                 Else
                     'No Object
                     If m_Bursary2_BursaryLK Is Nothing OrElse m_Bursary2_BursaryLK.ID <> Bursary2 Then
+                        m_Bursary2_BursaryLK = Nothing
                         'Select it
                         If Not ParentCollection Is Nothing Then
                             For Each _obj As LKBursaryViewModel In ParentCollection.BursaryLK
@@ -717,6 +720,7 @@ Partial Public Class DLInvoiceLineViewModel
                 Else
                     'No Object
                     If m_Remission_RemissionLK Is Nothing OrElse m_Remission_RemissionLK.ID <> Remission Then
+                        m_Remission_RemissionLK = Nothing
                         'Select it
                         If Not ParentCollection Is Nothing Then
                             For Each _obj As LKRemissionViewModel In ParentCollection.RemissionLK
