@@ -182,6 +182,7 @@ Partial Public Class DLInvoiceLineViewModel
                     ' The cached lookup is reused only while its ID still equals DiscountCodeID,
                     ' so a changed ID forces a new search.
                     If m_DiscountCodeID_DiscountCodeLK Is Nothing OrElse m_DiscountCodeID_DiscountCodeLK.ID <> DiscountCodeID Then
+                        m_DiscountCodeID_DiscountCodeLK = Nothing
                         If ParentCollection IsNot Nothing Then
                             For Each discountCode As LKDiscountCodeViewModel In ParentCollection.DiscountCodeLK
                                 ' DiscountCodeID has a value on this path, so the comparison is a
