@@ -91,6 +91,7 @@ Partial Public Class DLInvoiceLineViewModel
                 ' LedgerCode changes, the next read scans the list again. Each lookup is a
                 ' linear scan, so the cache keeps repeated bindings from rescanning.
                 If m_LedgerCode_LedgerCodeLK Is Nothing OrElse m_LedgerCode_LedgerCodeLK.ID <> LedgerCode Then
+                    m_LedgerCode_LedgerCodeLK = Nothing
                     If Not Me.ParentCollection Is Nothing Then
                         ' The first entry with a matching ID is taken, and later duplicates
                         ' are never reached.
@@ -109,8 +110,7 @@ Partial Public Class DLInvoiceLineViewModel
                         Next
                     End If
                 End If
-                ' Returns the cached record, or Nothing when nothing has been cached and no
-                ' entry matches.
+                ' Returns the cached record, or Nothing when no entry matches LedgerCode.
                 Return m_LedgerCode_LedgerCodeLK
             End If
         End Get
@@ -309,6 +309,7 @@ Partial Public Class DLInvoiceLineViewModel
                 ' Reused only while its ID equals CreatedBy. Otherwise the list is scanned
                 ' again and the first match is kept.
                 If m_CreatedBy_UserLK Is Nothing OrElse m_CreatedBy_UserLK.ID <> CreatedBy Then
+                    m_CreatedBy_UserLK = Nothing
                     If Not Me.ParentCollection Is Nothing Then
                         For Each i As LKUserViewModel In Me.ParentCollection.UserLK
                             If i.ID = Me.CreatedBy Then
@@ -325,7 +326,7 @@ Partial Public Class DLInvoiceLineViewModel
                         Next
                     End If
                 End If
-                ' Nothing when nothing has been cached and no user entry matches CreatedBy.
+                ' Nothing when no user entry matches CreatedBy.
                 Return m_CreatedBy_UserLK
             End If
         End Get
