@@ -301,6 +301,9 @@ Partial Public Class ucSaveDefinitionAs
         objOpenFileDlg.CheckFileExists = False
         Dim ShowDialogResult As New Nullable(Of Boolean)
         ShowDialogResult = objOpenFileDlg.ShowDialog()
+        If ShowDialogResult.GetValueOrDefault() Then
+            Me.SaveLocation = System.IO.Path.GetDirectoryName(objOpenFileDlg.FileName)
+        End If
         Dim SameEntry = (Me.SaveLocation = objOpenFileDlg.FileName)
         ShowDialogResult = (ShowDialogResult = (SameEntry))
         ShowDialogResult.GetValueOrDefault()
@@ -330,7 +333,7 @@ Partial Public Class ucSaveDefinitionAs
             End Select
         ElseIf SaveToDefault Then
             ' A default save writes only in IDE mode. Otherwise nothing is written.
-            If Tortenix.Core.ViewModels.Bootstrapper.UseVisualStudioVersionReports Then
+            If Tortenix.Core.ViewModels.Bootstrapper.UseVisualStudioVersionReports AndAlso vmInsightDocument.DesignFileName <> "" Then
                 Me.FileName = vmInsightDocument.DesignFileName
                 Dim CheckFileInfo As New IO.FileInfo(Me.FileName)
                 ' Clears only the ReadOnly bit and keeps the other attributes, so SaveDesign can
@@ -368,7 +371,7 @@ Partial Public Class ucSaveDefinitionAs
                             strNewFileName = strNewFileName & Me.DefinitionName & ".lblx"
                         End If
                         If Not Me.SaveToCustomDefinition Then
-                            Dim diFolder As New IO.DirectoryInfo(System.IO.Path.GetDirectoryName(Me.SaveLocation))
+                            Dim diFolder As New IO.DirectoryInfo(Me.SaveLocation)
                             If Not diFolder.Exists Then
                                 diFolder.Create()
                             End If
@@ -404,16 +407,15 @@ Partial Public Class ucSaveDefinitionAs
                             Dim objSerialiser As New Tortenix.Xperios.ViewModels.ReportSerialiser
                             objSerialiser.SerialiseCustomDefinition(strNewFileName, Me.vmInsightDocument.Design)
                         Else
-                            Dim diFolder As New IO.DirectoryInfo(System.IO.Path.GetDirectoryName(Me.SaveLocation))
+                            Dim diFolder As New IO.DirectoryInfo(Me.SaveLocation)
                             If Not diFolder.Exists Then
                                 diFolder.Create()
                             End If
                             strNewFileName = Me.SaveLocation & "\" & strNewFileName
                             Dim objSerialiser As New Tortenix.Xperios.ViewModels.ReportSerialiser
                             objSerialiser.SaveDesign(strNewFileName, Me.vmInsightDocument.Design)
-                            ' Here DesignFileName keeps only the file name, unlike the
-                            ' default-save branch, which keeps the full path.
-                            Me.vmInsightDocument.DesignFileName = System.IO.Path.GetFileName(strNewFileName)
+                            ' Here DesignFileName keeps the full path, as in the default-save branch.
+                            Me.vmInsightDocument.DesignFileName = strNewFileName
                         End If
                     Case Else
                         ' Do nothing
