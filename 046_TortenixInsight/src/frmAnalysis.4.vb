@@ -356,6 +356,9 @@ ConnectionFound:
                                     Exit Function
                                 End If
                             End If
+
+                        Case Else
+                            Exit Function
                     End Select
                 End While
 

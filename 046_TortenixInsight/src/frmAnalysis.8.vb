@@ -365,6 +365,9 @@ Partial Public Class frmAnalysis
                         tbManager.Tools("ShowHideSQL").SharedProps.Enabled = False
                         Complete = True
                     End If
+
+                Case Else
+                    Exit Sub
             End Select
         End While
 
