@@ -406,6 +406,7 @@ Public Class frmFormulaEditor
                         Dim Node As Infragistics.Win.UltraWinTree.UltraTreeNode
                         Node = ReportsNode.Nodes.Add(Item.Name)
                         Node.Tag = New NodeInfo(NodeTypeEnum.SummaryField, GetType(System.Double), Item.Name)
+                        Node.SetCellValue(tvFieldExplorer.ColumnSettings.RootColumnSet.Columns(0), Item.Name)
 
                         'Add DataFieldImage
                         Node.LeftImages.Add(My.Resources.SummaryField)
@@ -413,6 +414,7 @@ Public Class frmFormulaEditor
                         Dim Node As Infragistics.Win.UltraWinTree.UltraTreeNode
                         Node = ReportsNode.Nodes.Add(Item.Name)
                         Node.Tag = New NodeInfo(NodeTypeEnum.TextField, GetType(System.String), Item.Name)
+                        Node.SetCellValue(tvFieldExplorer.ColumnSettings.RootColumnSet.Columns(0), Item.Name)
 
                         'Add DataFieldImage
                         Node.LeftImages.Add(My.Resources.TextField16)
