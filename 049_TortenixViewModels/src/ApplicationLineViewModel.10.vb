@@ -730,7 +730,6 @@ Partial Public Class ApplicationLineViewModel
 
       Else
 
-        SchoolID = Nothing
 
       End If
 

@@ -783,7 +783,6 @@ Partial Public Class ApplicationLineViewModel
       If value = False Then
         ExamSessionGrade = Nothing
       Else
-        ExamSessionGrade = Nothing
       End If
       RaisePropertyChanged(NameOf(ExamSessionGrade_IsChecked))
       RaisePropertyChanged(NameOf(ExamSessionGrade_Visible))

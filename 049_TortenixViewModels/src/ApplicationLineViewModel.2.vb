@@ -606,7 +606,6 @@ Partial Public Class ApplicationLineViewModel
             If Not value Then
                 DiscountCodeID = Nothing
             Else
-                DiscountCodeID = Nothing
             End If
 
             RaisePropertyChanged("DiscountCodeID_IsChecked")

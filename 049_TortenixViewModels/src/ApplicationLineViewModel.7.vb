@@ -351,7 +351,6 @@ Partial Public Class ApplicationLineViewModel
             If Not value Then
                 Disability1 = Nothing
             Else
-                Disability1 = Nothing
             End If
             ' Disability1_Visible is raised too, because in Summary view it depends on
             ' Disability1.HasValue. PropertyModified receives the old HasValue, not the old Guid.
@@ -439,7 +438,6 @@ Partial Public Class ApplicationLineViewModel
             If Not value Then
                 Disability2 = Nothing
             Else
-                Disability2 = Nothing
             End If
             RaisePropertyChanged("Disability2_IsChecked")
             RaisePropertyChanged("Disability2_Visible")
@@ -524,7 +522,6 @@ Partial Public Class ApplicationLineViewModel
             If Not value Then
                 Disability3 = Nothing
             Else
-                Disability3 = Nothing
             End If
             RaisePropertyChanged("Disability3_IsChecked")
             RaisePropertyChanged("Disability3_Visible")
@@ -609,7 +606,6 @@ Partial Public Class ApplicationLineViewModel
             If Not value Then
                 Disability4 = Nothing
             Else
-                Disability4 = Nothing
             End If
             RaisePropertyChanged("Disability4_IsChecked")
             RaisePropertyChanged("Disability4_Visible")
@@ -694,7 +690,6 @@ Partial Public Class ApplicationLineViewModel
             If Not value Then
                 Disability5 = Nothing
             Else
-                Disability5 = Nothing
             End If
             RaisePropertyChanged("Disability5_IsChecked")
             RaisePropertyChanged("Disability5_Visible")
@@ -779,7 +774,6 @@ Partial Public Class ApplicationLineViewModel
             If Not value Then
                 Disability6 = Nothing
             Else
-                Disability6 = Nothing
             End If
             RaisePropertyChanged("Disability6_IsChecked")
             RaisePropertyChanged("Disability6_Visible")
