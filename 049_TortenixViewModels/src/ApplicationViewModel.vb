@@ -437,7 +437,6 @@ Partial Public Class ApplicationViewModel
                 ' notification, modified flags and PropertyModified run as well.
                 ZendevioContactID = Nothing
             Else
-                ZendevioContactID = Nothing
             End If
             RaisePropertyChanged("ZendevioContactID_IsChecked")
             ' ZendevioContactID_Visible depends on HasValue, so it is raised together with the
@@ -537,7 +536,6 @@ Partial Public Class ApplicationViewModel
             If Not value Then
                 Booker = Nothing
             Else
-                Booker = Nothing
             End If
             RaisePropertyChanged("Booker_IsChecked")
             ' Booker_Visible depends on HasValue, so it is refreshed together with the check
@@ -710,7 +708,6 @@ Partial Public Class ApplicationViewModel
             If Not value Then
                 Debtor = Nothing
             Else
-                Debtor = Nothing
             End If
             RaisePropertyChanged("Debtor_IsChecked")
             RaisePropertyChanged("Debtor_Visible")
