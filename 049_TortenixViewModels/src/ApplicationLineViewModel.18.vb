@@ -36,6 +36,7 @@ Partial Public Class ApplicationLineViewModel
                         ' and stops at the first match, so with duplicate IDs the earliest
                         ' item wins.
                         If m_AdditionalInformationForm_TortenixFormLK Is Nothing OrElse m_AdditionalInformationForm_TortenixFormLK.ID <> AdditionalInformationForm Then
+                            m_AdditionalInformationForm_TortenixFormLK = Nothing
                             If ParentCollection IsNot Nothing Then
                                 For Each Item In ParentCollection.TortenixFormLK
                                     If Item.ID = AdditionalInformationForm Then
@@ -224,6 +225,7 @@ Partial Public Class ApplicationLineViewModel
                         Return Nothing
                     Else
                         If m_HireInformationForm_TortenixFormLK Is Nothing OrElse m_HireInformationForm_TortenixFormLK.ID <> HireInformationForm Then
+                            m_HireInformationForm_TortenixFormLK = Nothing
                             If ParentCollection IsNot Nothing Then
                                 For Each Item In ParentCollection.TortenixFormLK
                                     If Item.ID = HireInformationForm Then
@@ -389,6 +391,7 @@ Partial Public Class ApplicationLineViewModel
                     Return Nothing
                 Else
                     If m_ServiceType_ServiceTypeLK Is Nothing OrElse m_ServiceType_ServiceTypeLK.ID <> ServiceType Then
+                        m_ServiceType_ServiceTypeLK = Nothing
                         If ParentCollection IsNot Nothing Then
                             For Each Item In ParentCollection.ServiceTypeLK
                                 If Item.ID = ServiceType Then

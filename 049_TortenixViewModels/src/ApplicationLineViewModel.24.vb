@@ -22,6 +22,7 @@ Partial Public Class ApplicationLineViewModel
         ElseIf ParentCollection Is Nothing AndAlso BursaryLK Is Nothing Then
           Return Nothing
         ElseIf m_Bursary1_BursaryLK Is Nothing OrElse m_Bursary1_BursaryLK.ID <> Bursary1 Then
+          m_Bursary1_BursaryLK = Nothing
           ' A parent collection's list takes precedence; the line's own BursaryLK list is read
           ' only when there is no parent collection.
           If Not ParentCollection Is Nothing Then
@@ -178,6 +179,7 @@ Partial Public Class ApplicationLineViewModel
         ElseIf ParentCollection Is Nothing AndAlso BursaryLK Is Nothing Then
           Return Nothing
         ElseIf m_Bursary2_BursaryLK Is Nothing OrElse m_Bursary2_BursaryLK.ID <> Bursary2 Then
+          m_Bursary2_BursaryLK = Nothing
           If Not ParentCollection Is Nothing Then
             For Each lk As LKBursaryViewModel In ParentCollection.BursaryLK
               If lk.ID = Bursary2 Then
@@ -318,6 +320,7 @@ Partial Public Class ApplicationLineViewModel
         ElseIf ParentCollection Is Nothing AndAlso TortenixFormLK Is Nothing Then
           Return Nothing
         ElseIf m_MedicalInformationForm_TortenixFormLK Is Nothing OrElse m_MedicalInformationForm_TortenixFormLK.ID <> MedicalInformationForm Then
+          m_MedicalInformationForm_TortenixFormLK = Nothing
           If Not ParentCollection Is Nothing Then
             For Each lk As LKTortenixFormViewModel In ParentCollection.TortenixFormLK
               If lk.ID = MedicalInformationForm Then
@@ -500,6 +503,7 @@ Partial Public Class ApplicationLineViewModel
         ElseIf ParentCollection Is Nothing AndAlso ExamBoardCentreLK Is Nothing Then
           Return Nothing
         ElseIf m_ExamCentre_ExamBoardCentreLK Is Nothing OrElse m_ExamCentre_ExamBoardCentreLK.ID <> ExamCentre Then
+          m_ExamCentre_ExamBoardCentreLK = Nothing
           If Not ParentCollection Is Nothing Then
             For Each lk As LKExamBoardCentreViewModel In ParentCollection.ExamBoardCentreLK
               If lk.ID = ExamCentre Then

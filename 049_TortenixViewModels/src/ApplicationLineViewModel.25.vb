@@ -105,6 +105,7 @@ Partial Public Class ApplicationLineViewModel
 					' The cached item is reused only while its ID matches ExamBoardGrade.
 					' Changing ExamBoardGrade forces a fresh search.
 					If m_ExamBoardGrade_ExamBoardGradeLK Is Nothing OrElse m_ExamBoardGrade_ExamBoardGradeLK.ID <> Me.ExamBoardGrade Then
+						m_ExamBoardGrade_ExamBoardGradeLK = Nothing
 						'Look in the extra lookup tables
 
 						If Me.ParentCollection Is Nothing = False Then
@@ -366,6 +367,7 @@ Partial Public Class ApplicationLineViewModel
 				Else
 
 					If m_Subject_SubjectLK Is Nothing OrElse m_Subject_SubjectLK.ID <> Me.Subject Then
+						m_Subject_SubjectLK = Nothing
 						'Look in the extra lookup tables
 
 						If Me.ParentCollection Is Nothing = False Then
