@@ -1023,6 +1023,7 @@ Partial Public Class ActivityPlanYearViewModel
             ' The cached item is reused while its ID still equals AcademicYear. Otherwise the list
             ' is searched linearly and the first match is kept.
             If m_AcademicYear_AcademicYearLK Is Nothing OrElse m_AcademicYear_AcademicYearLK.ID <> AcademicYear Then
+                m_AcademicYear_AcademicYearLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each lk In ParentCollection.AcademicYearLK
                         If lk.ID = AcademicYear Then
@@ -1355,6 +1356,7 @@ Partial Public Class ActivityPlanYearViewModel
                 ' The cached item is reused while its ID matches ActivityRate. Otherwise the first
                 ' matching item in the list is taken.
                 If m_ActivityRate_ActivityRateLK Is Nothing OrElse m_ActivityRate_ActivityRateLK.ID <> ActivityRate Then
+                    m_ActivityRate_ActivityRateLK = Nothing
                     If ParentCollection IsNot Nothing Then
                         For Each lk In ParentCollection.ActivityRateLK
                             If lk.ID = ActivityRate Then

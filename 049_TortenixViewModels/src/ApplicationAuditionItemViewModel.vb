@@ -1233,6 +1233,7 @@ Public Class ApplicationAuditionItemViewModel
           ' The cached entry is reused while its ID matches Genre. Otherwise the list is scanned
           ' in order and the first entry with a matching ID is taken, archived entries included.
           If m_Genre_GenreLK Is Nothing OrElse m_Genre_GenreLK.ID <> Genre Then
+            m_Genre_GenreLK = Nothing
             If ParentCollection IsNot Nothing Then
               For Each LKitem In ParentCollection.GenreLK
                 If LKitem.ID = Genre Then
@@ -1423,6 +1424,7 @@ Public Class ApplicationAuditionItemViewModel
           ' The cached entry is reused while its ID matches; otherwise the first entry with a
           ' matching ID is taken.
           If m_Subject_SubjectLK Is Nothing OrElse m_Subject_SubjectLK.ID <> Subject Then
+            m_Subject_SubjectLK = Nothing
             If ParentCollection IsNot Nothing Then
               For Each LKitem In ParentCollection.SubjectLK
                 If LKitem.ID = Subject Then
@@ -1603,6 +1605,7 @@ Public Class ApplicationAuditionItemViewModel
           ' The cached entry is reused while its ID matches; otherwise the first entry with a
           ' matching ID is taken.
           If m_ExamBoard_ExamBoardLK Is Nothing OrElse m_ExamBoard_ExamBoardLK.ID <> ExamBoard Then
+            m_ExamBoard_ExamBoardLK = Nothing
             If ParentCollection IsNot Nothing Then
               For Each LKitem In ParentCollection.ExamBoardLK
                 If LKitem.ID = ExamBoard Then
@@ -1742,6 +1745,7 @@ Public Class ApplicationAuditionItemViewModel
           ' The cached entry is reused while its ID matches; otherwise the first entry with a
           ' matching ID is taken.
           If m_ExamBoardGrade_ExamBoardGradeLK Is Nothing OrElse m_ExamBoardGrade_ExamBoardGradeLK.ID <> ExamBoardGrade Then
+            m_ExamBoardGrade_ExamBoardGradeLK = Nothing
             If ParentCollection IsNot Nothing Then
               For Each LKitem In ParentCollection.ExamBoardGradeLK
                 If LKitem.ID = ExamBoardGrade Then
@@ -1921,6 +1925,7 @@ Public Class ApplicationAuditionItemViewModel
           ' This cache is separate from ExamBoardGrade's, so the two grade fields can resolve to
           ' different entries of the same list.
           If m_ExamBoardGradeCurrentEstimate_ExamBoardGradeLK Is Nothing OrElse m_ExamBoardGradeCurrentEstimate_ExamBoardGradeLK.ID <> ExamBoardGradeCurrentEstimate Then
+            m_ExamBoardGradeCurrentEstimate_ExamBoardGradeLK = Nothing
             If ParentCollection IsNot Nothing Then
               For Each LKitem In ParentCollection.ExamBoardGradeLK
                 If LKitem.ID = ExamBoardGradeCurrentEstimate Then
@@ -2099,6 +2104,7 @@ Public Class ApplicationAuditionItemViewModel
           ' The cached entry is reused while its ID matches; otherwise the first entry with a
           ' matching ID is taken.
           If m_LearningDuration_LearningDurationLK Is Nothing OrElse m_LearningDuration_LearningDurationLK.ID <> LearningDuration Then
+            m_LearningDuration_LearningDurationLK = Nothing
             If ParentCollection IsNot Nothing Then
               For Each LKitem In ParentCollection.LearningDurationLK
                 If LKitem.ID = LearningDuration Then
