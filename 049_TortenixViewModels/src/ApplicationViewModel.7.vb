@@ -50,6 +50,7 @@ Partial Public Class ApplicationViewModel
                 ' The cache is reused while its ID still equals InterestSource and is searched
                 ' again only when the ID changes.
                 If m_InterestSource_InterestSourceLK Is Nothing OrElse m_InterestSource_InterestSourceLK.ID <> InterestSource Then
+                    m_InterestSource_InterestSourceLK = Nothing
                     'Find the Lookup Viewmodel and set the cache variable
                     If ParentCollection IsNot Nothing Then
                         For Each rec In ParentCollection.InterestSourceLK
