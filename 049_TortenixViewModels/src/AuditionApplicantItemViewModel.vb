@@ -284,6 +284,7 @@ Public ReadOnly Property Subject_Archive As Boolean
         If (m_ExamBoard_ExamBoardLK IsNot Nothing) AndAlso (m_ExamBoard_ExamBoardLK.ID = ExamBoard) Then
 
         Else
+          m_ExamBoard_ExamBoardLK = Nothing
           If ParentCollection IsNot Nothing Then
             For Each _LKObject In ParentCollection.ExamBoardLK
               If _LKObject.ID = ExamBoard Then
@@ -454,6 +455,7 @@ Public ReadOnly Property ExamBoard_Archive As Boolean
         If (m_ExamBoardGrade_ExamBoardGradeLK IsNot Nothing) AndAlso (m_ExamBoardGrade_ExamBoardGradeLK.ID = ExamBoardGrade) Then
 
         Else
+          m_ExamBoardGrade_ExamBoardGradeLK = Nothing
           If ParentCollection IsNot Nothing Then
             For Each _LKObject In ParentCollection.ExamBoardGradeLK
               If _LKObject.ID = ExamBoardGrade Then
@@ -676,6 +678,7 @@ Public ReadOnly Property ExamBoardGrade_Archive As Boolean
         If (m_ExamBoardGradeCurrentEstimate_ExamBoardGradeLK IsNot Nothing) AndAlso (m_ExamBoardGradeCurrentEstimate_ExamBoardGradeLK.ID = ExamBoardGradeCurrentEstimate) Then
 
         Else
+          m_ExamBoardGradeCurrentEstimate_ExamBoardGradeLK = Nothing
           If ParentCollection IsNot Nothing Then
             ' This searches the same ExamBoardGradeLK list used for ExamBoardGrade; the first
             ' matching ID wins.
