@@ -353,6 +353,7 @@ Partial Public Class AuditionApplicantViewModel
             ' The cached item is reused while its ID still equals Bursary1, and the list is
             ' scanned only after the ID changes. On duplicate IDs the first match wins.
             If m_Bursary1_BursaryLK Is Nothing OrElse m_Bursary1_BursaryLK.ID <> Bursary1 Then
+                m_Bursary1_BursaryLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each lItem In ParentCollection.BursaryLK
                         If lItem.ID = Bursary1 Then
@@ -504,6 +505,7 @@ Partial Public Class AuditionApplicantViewModel
             ' Reused while the ID matches Bursary2, otherwise the first matching list item is
             ' taken.
             If m_Bursary2_BursaryLK Is Nothing OrElse m_Bursary2_BursaryLK.ID <> Bursary2 Then
+                m_Bursary2_BursaryLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each lItem In ParentCollection.BursaryLK
                         If lItem.ID = Bursary2 Then
@@ -650,6 +652,7 @@ Partial Public Class AuditionApplicantViewModel
             ' The cached item is reused while its ID matches VATCode, and on duplicates the first
             ' match in the list wins.
             If m_VATCode_VATCodeLK Is Nothing OrElse m_VATCode_VATCodeLK.ID <> VATCode Then
+                m_VATCode_VATCodeLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each lItem In ParentCollection.VATCodeLK
                         If lItem.ID = VATCode Then

@@ -246,6 +246,7 @@ Partial Public Class AuditionApplicantViewModel
             End If
           End If
           If fetchNeeded Then
+            m_AdditionalInformationForm_TortenixFormLK = Nothing
             If ParentCollection Is Nothing Then
               For Each l In TortenixFormLK
                 If l.ID = AdditionalInformationForm Then
@@ -456,6 +457,7 @@ Partial Public Class AuditionApplicantViewModel
             End If
           End If
           If fetchNeeded Then
+            m_LeaveReason_LeaveReasonLK = Nothing
             If ParentCollection Is Nothing Then
               For Each l In LeaveReasonLK
                 If l.ID = LeaveReason Then
