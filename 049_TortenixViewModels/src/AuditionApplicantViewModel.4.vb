@@ -33,9 +33,9 @@ Partial Public Class AuditionApplicantViewModel
             Return m_DiscountCodeLK
         End Get
         Set(value As List(Of LKDiscountCodeViewModel))
-            ' PropertyChanged is raised for "DiscountCode", not for this list property, and
-            ' only when ChangePropertyValue reports a change.
-            If ChangePropertyValue(m_DiscountCodeLK, value, "") Then RaisePropertyChanged("DiscountCode")
+            ' PropertyChanged is raised for this list property only when ChangePropertyValue
+            ' reports a change.
+            If ChangePropertyValue(m_DiscountCodeLK, value, "") Then RaisePropertyChanged("DiscountCodeLK")
         End Set
     End Property
 
@@ -59,7 +59,7 @@ Partial Public Class AuditionApplicantViewModel
             Return m_BursaryLK
         End Get
         Set(value As List(Of LKBursaryViewModel))
-            If ChangePropertyValue(m_BursaryLK, value, "") Then RaisePropertyChanged("Bursary")
+            If ChangePropertyValue(m_BursaryLK, value, "") Then RaisePropertyChanged("BursaryLK")
         End Set
     End Property
 
@@ -83,7 +83,7 @@ Partial Public Class AuditionApplicantViewModel
             Return m_VATCodeLK
         End Get
         Set(value As List(Of LKVATCodeViewModel))
-            If ChangePropertyValue(m_VATCodeLK, value, "") Then RaisePropertyChanged("VATCode")
+            If ChangePropertyValue(m_VATCodeLK, value, "") Then RaisePropertyChanged("VATCodeLK")
         End Set
     End Property
 
@@ -107,7 +107,7 @@ Partial Public Class AuditionApplicantViewModel
             Return m_InterestSourceLK
         End Get
         Set(value As List(Of LKInterestSourceViewModel))
-            If ChangePropertyValue(m_InterestSourceLK, value, "") Then RaisePropertyChanged("InterestSource")
+            If ChangePropertyValue(m_InterestSourceLK, value, "") Then RaisePropertyChanged("InterestSourceLK")
         End Set
     End Property
 
@@ -131,7 +131,7 @@ Partial Public Class AuditionApplicantViewModel
             Return m_TortenixFormLK
         End Get
         Set(value As List(Of LKTortenixFormViewModel))
-            If ChangePropertyValue(m_TortenixFormLK, value, "") Then RaisePropertyChanged("TortenixForm")
+            If ChangePropertyValue(m_TortenixFormLK, value, "") Then RaisePropertyChanged("TortenixFormLK")
         End Set
     End Property
 
@@ -155,7 +155,7 @@ Partial Public Class AuditionApplicantViewModel
             Return m_LeaveReasonLK
         End Get
         Set(value As List(Of LKLeaveReasonViewModel))
-            If ChangePropertyValue(m_LeaveReasonLK, value, "") Then RaisePropertyChanged("LeaveReason")
+            If ChangePropertyValue(m_LeaveReasonLK, value, "") Then RaisePropertyChanged("LeaveReasonLK")
         End Set
     End Property
 
@@ -179,7 +179,7 @@ Partial Public Class AuditionApplicantViewModel
             Return m_GenreLK
         End Get
         Set(value As List(Of LKGenreViewModel))
-            If ChangePropertyValue(m_GenreLK, value, "") Then RaisePropertyChanged("Genre")
+            If ChangePropertyValue(m_GenreLK, value, "") Then RaisePropertyChanged("GenreLK")
         End Set
     End Property
 
@@ -203,7 +203,7 @@ Partial Public Class AuditionApplicantViewModel
             Return m_SubjectLK
         End Get
         Set(value As List(Of LKSubjectViewModel))
-            If ChangePropertyValue(m_SubjectLK, value, "") Then RaisePropertyChanged("Subject")
+            If ChangePropertyValue(m_SubjectLK, value, "") Then RaisePropertyChanged("SubjectLK")
         End Set
     End Property
 
@@ -227,7 +227,7 @@ Partial Public Class AuditionApplicantViewModel
             Return m_ExamBoardLK
         End Get
         Set(value As List(Of LKExamBoardViewModel))
-            If ChangePropertyValue(m_ExamBoardLK, value, "") Then RaisePropertyChanged("ExamBoard")
+            If ChangePropertyValue(m_ExamBoardLK, value, "") Then RaisePropertyChanged("ExamBoardLK")
         End Set
     End Property
 
@@ -251,7 +251,7 @@ Partial Public Class AuditionApplicantViewModel
             Return m_ExamBoardGradeLK
         End Get
         Set(value As List(Of LKExamBoardGradeViewModel))
-            If ChangePropertyValue(m_ExamBoardGradeLK, value, "") Then RaisePropertyChanged("ExamBoardGrade")
+            If ChangePropertyValue(m_ExamBoardGradeLK, value, "") Then RaisePropertyChanged("ExamBoardGradeLK")
         End Set
     End Property
 
@@ -275,7 +275,7 @@ Partial Public Class AuditionApplicantViewModel
             Return m_LearningDurationLK
         End Get
         Set(value As List(Of LKLearningDurationViewModel))
-            If ChangePropertyValue(m_LearningDurationLK, value, "") Then RaisePropertyChanged("LearningDuration")
+            If ChangePropertyValue(m_LearningDurationLK, value, "") Then RaisePropertyChanged("LearningDurationLK")
         End Set
     End Property
 
