@@ -13,7 +13,7 @@ Partial Public Class CardScheduleLineViewModel
     ''' </summary>
     Public Async Function EnsureCardTransaction1_CardTransactionLKLoaded() As Task
 
-        If m_CardTransaction1_CardTransactionLK Is Nothing OrElse (m_CardTransaction1_CardTransactionLK.ID <> Me.CardTransaction1) Then
+        If Me.CardTransaction1.HasValue AndAlso (m_CardTransaction1_CardTransactionLK Is Nothing OrElse (m_CardTransaction1_CardTransactionLK.ID <> Me.CardTransaction1)) Then
             Dim proxy As New CardTransactionProxy
             Dim reply As ServerLKModelReplyContext(Of LKCardTransactionModel) = Await proxy.CardTransactionLookupItemAsync(Me.CardTransaction1.Value, False)
             ' On failure the previous lookup is kept and no change events are raised, so the
@@ -39,7 +39,7 @@ Partial Public Class CardScheduleLineViewModel
     ''' </summary>
     Public Async Function EnsureCardTransaction2_CardTransactionLKLoaded() As Task
 
-        If m_CardTransaction2_CardTransactionLK Is Nothing OrElse (m_CardTransaction2_CardTransactionLK.ID <> Me.CardTransaction2) Then
+        If Me.CardTransaction2.HasValue AndAlso (m_CardTransaction2_CardTransactionLK Is Nothing OrElse (m_CardTransaction2_CardTransactionLK.ID <> Me.CardTransaction2)) Then
             Dim proxy As New CardTransactionProxy
             Dim reply As ServerLKModelReplyContext(Of LKCardTransactionModel) = Await proxy.CardTransactionLookupItemAsync(Me.CardTransaction2.Value, False)
             If reply.Success = False Then
@@ -59,7 +59,7 @@ Partial Public Class CardScheduleLineViewModel
     ''' </summary>
     Public Async Function EnsureCardTransaction3_CardTransactionLKLoaded() As Task
 
-        If m_CardTransaction3_CardTransactionLK Is Nothing OrElse (m_CardTransaction3_CardTransactionLK.ID <> Me.CardTransaction3) Then
+        If Me.CardTransaction3.HasValue AndAlso (m_CardTransaction3_CardTransactionLK Is Nothing OrElse (m_CardTransaction3_CardTransactionLK.ID <> Me.CardTransaction3)) Then
             Dim proxy As New CardTransactionProxy
             Dim reply As ServerLKModelReplyContext(Of LKCardTransactionModel) = Await proxy.CardTransactionLookupItemAsync(Me.CardTransaction3.Value, False)
             If reply.Success = False Then
@@ -79,7 +79,7 @@ Partial Public Class CardScheduleLineViewModel
     ''' </summary>
     Public Async Function EnsureCardTransaction4_CardTransactionLKLoaded() As Task
 
-        If m_CardTransaction4_CardTransactionLK Is Nothing OrElse (m_CardTransaction4_CardTransactionLK.ID <> Me.CardTransaction4) Then
+        If Me.CardTransaction4.HasValue AndAlso (m_CardTransaction4_CardTransactionLK Is Nothing OrElse (m_CardTransaction4_CardTransactionLK.ID <> Me.CardTransaction4)) Then
             Dim proxy As New CardTransactionProxy
             Dim reply As ServerLKModelReplyContext(Of LKCardTransactionModel) = Await proxy.CardTransactionLookupItemAsync(Me.CardTransaction4.Value, False)
             If reply.Success = False Then

@@ -14,10 +14,9 @@ Partial Public Class CardScheduleLineViewModel
   ''' Awaiting it when the cached ID already matches does nothing.
   ''' </summary>
   Public Async Function EnsureCardTransaction3FailedEmail_ContactActivityItemLKLoaded() As Task
-    ' The key is nullable and read with .Value below, so it must hold a value whenever no lookup
-    ' is cached. If a lookup is cached and the key is empty, the lifted comparison is not True,
-    ' so the old lookup is kept.
-    If (Me.m_CardTransaction3FailedEmail_ContactActivityItemLK Is Nothing) OrElse (Me.m_CardTransaction3FailedEmail_ContactActivityItemLK.ID <> Me.CardTransaction3FailedEmail) Then
+    ' The key is nullable and read with .Value below, so with no key the load is skipped and any
+    ' cached lookup is kept.
+    If Me.CardTransaction3FailedEmail.HasValue AndAlso ((Me.m_CardTransaction3FailedEmail_ContactActivityItemLK Is Nothing) OrElse (Me.m_CardTransaction3FailedEmail_ContactActivityItemLK.ID <> Me.CardTransaction3FailedEmail)) Then
       Dim CardTransaction3FailedEmail_ContactActivityItemProxy As New ContactActivityItemProxy
       Dim CardTransaction3FailedEmail_ContactActivityItemResults As ServerLKModelReplyContext(Of LKContactActivityItemModel)
 
@@ -48,7 +47,7 @@ Partial Public Class CardScheduleLineViewModel
   ''' CardTransaction4FailedEmail.
   ''' </summary>
   Public Async Function EnsureCardTransaction4FailedEmail_ContactActivityItemLKLoaded() As Task
-    If (Me.m_CardTransaction4FailedEmail_ContactActivityItemLK Is Nothing) OrElse (Me.m_CardTransaction4FailedEmail_ContactActivityItemLK.ID <> Me.CardTransaction4FailedEmail) Then
+    If Me.CardTransaction4FailedEmail.HasValue AndAlso ((Me.m_CardTransaction4FailedEmail_ContactActivityItemLK Is Nothing) OrElse (Me.m_CardTransaction4FailedEmail_ContactActivityItemLK.ID <> Me.CardTransaction4FailedEmail)) Then
       Dim CardTransaction4FailedEmail_ContactActivityItemProxy As New ContactActivityItemProxy
       Dim CardTransaction4FailedEmail_ContactActivityItemResults As ServerLKModelReplyContext(Of LKContactActivityItemModel)
 
@@ -74,7 +73,7 @@ Partial Public Class CardScheduleLineViewModel
   ''' Same rules, applied to the CardTransactionSuccessEmail lookup.
   ''' </summary>
   Public Async Function EnsureCardTransactionSuccessEmail_ContactActivityItemLKLoaded() As Task
-    If (Me.m_CardTransactionSuccessEmail_ContactActivityItemLK Is Nothing) OrElse (Me.m_CardTransactionSuccessEmail_ContactActivityItemLK.ID <> Me.CardTransactionSuccessEmail) Then
+    If Me.CardTransactionSuccessEmail.HasValue AndAlso ((Me.m_CardTransactionSuccessEmail_ContactActivityItemLK Is Nothing) OrElse (Me.m_CardTransactionSuccessEmail_ContactActivityItemLK.ID <> Me.CardTransactionSuccessEmail)) Then
       Dim CardTransactionSuccessEmail_ContactActivityItemProxy As New ContactActivityItemProxy
       Dim CardTransactionSuccessEmail_ContactActivityItemResults As ServerLKModelReplyContext(Of LKContactActivityItemModel)
 
