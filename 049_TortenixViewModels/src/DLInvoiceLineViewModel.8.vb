@@ -26,6 +26,7 @@ Partial Public Class DLInvoiceLineViewModel
                 ' only when the ID changes keeps the many AuthorisedBy_* getters from each walking
                 ' the list.
                 If m_AuthorisedBy_UserLK Is Nothing OrElse m_AuthorisedBy_UserLK.ID <> AuthorisedBy Then
+                    m_AuthorisedBy_UserLK = Nothing
                     If ParentCollection IsNot Nothing Then
                         ' This is a linear scan and the first row with a matching ID wins, so a
                         ' duplicate ID later in the list is never picked.
@@ -608,6 +609,7 @@ Partial Public Class DLInvoiceLineViewModel
                 ' The cached row is kept while its ID equals ServiceType. Otherwise the first
                 ' matching row of the list that applies is taken.
                 If m_ServiceType_ServiceTypeLK Is Nothing OrElse m_ServiceType_ServiceTypeLK.ID <> ServiceType Then
+                    m_ServiceType_ServiceTypeLK = Nothing
                     If ParentCollection IsNot Nothing Then
                         For Each itm In ParentCollection.ServiceTypeLK
                             If itm.ID = ServiceType Then
