@@ -44,7 +44,6 @@ Partial Public Class ConfigurationViewModel
             If Not value Then
                 EmailTemplateFailedPayment = Nothing
             Else
-                EmailTemplateFailedPayment = Nothing
             End If
             ' Visible is re-raised because in Insert mode it depends on whether the value is set.
             ' These names are passed as strings and must match the property names exactly.
@@ -173,7 +172,6 @@ Partial Public Class ConfigurationViewModel
             If Not value Then
                 EmailTemplateInvoicePaymentProcessed = Nothing
             Else
-                EmailTemplateInvoicePaymentProcessed = Nothing
             End If
             RaisePropertyChanged("EmailTemplateInvoicePaymentProcessed_IsChecked")
             ' Visible is re-raised because in Insert mode it follows whether this value is set.
@@ -282,7 +280,6 @@ Partial Public Class ConfigurationViewModel
             If Not value Then
                 EmailTemplateNewAccount = Nothing
             Else
-                EmailTemplateNewAccount = Nothing
             End If
             RaisePropertyChanged("EmailTemplateNewAccount_IsChecked")
             ' Visible is re-raised because in Insert mode it follows whether this value is set.
@@ -390,7 +387,6 @@ Partial Public Class ConfigurationViewModel
             If Not value Then
                 EmailTemplatePaymentAndScheduleSuccess = Nothing
             Else
-                EmailTemplatePaymentAndScheduleSuccess = Nothing
             End If
             RaisePropertyChanged("EmailTemplatePaymentAndScheduleSuccess_IsChecked")
             ' Visible is re-raised because in Insert mode it follows whether this value is set.
@@ -497,7 +493,6 @@ Partial Public Class ConfigurationViewModel
             If Not value Then
                 EmailTemplatePaymentSuccess = Nothing
             Else
-                EmailTemplatePaymentSuccess = Nothing
             End If
             RaisePropertyChanged("EmailTemplatePaymentSuccess_IsChecked")
             ' Visible is re-raised because in Insert mode it follows whether this value is set.
@@ -604,7 +599,6 @@ Partial Public Class ConfigurationViewModel
             If Not value Then
                 EmailTemplateScheduledPayment = Nothing
             Else
-                EmailTemplateScheduledPayment = Nothing
             End If
             RaisePropertyChanged("EmailTemplateScheduledPayment_IsChecked")
             ' Visible is re-raised because in Insert mode it follows whether this value is set.
@@ -711,7 +705,6 @@ Partial Public Class ConfigurationViewModel
             If Not value Then
                 EmailTemplateScheduledPaymentProcessed = Nothing
             Else
-                EmailTemplateScheduledPaymentProcessed = Nothing
             End If
             RaisePropertyChanged("EmailTemplateScheduledPaymentProcessed_IsChecked")
             ' Visible is re-raised because in Insert mode it follows whether this value is set.
@@ -818,7 +811,6 @@ Partial Public Class ConfigurationViewModel
             If Not value Then
                 EmailTemplateScheduledPaymentAmended = Nothing
             Else
-                EmailTemplateScheduledPaymentAmended = Nothing
             End If
             RaisePropertyChanged("EmailTemplateScheduledPaymentAmended_IsChecked")
             ' This name string must match the visibility property exactly for bindings to refresh.
