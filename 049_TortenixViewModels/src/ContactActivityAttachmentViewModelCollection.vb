@@ -261,13 +261,12 @@ Public Class ContactActivityAttachmentViewModelCollection
         Dim syncContactActivityAttachmentModelList As New List(Of syncContactActivityAttachmentModel)
         Dim DeleteContactActivityAttachmentList As New List(Of Guid)
 
-        ' An item whose lookup has ModifyProperties goes to the sync list even when it is also
-        ' deleted, because of the ElseIf order. Such an item never reaches the delete list.
+        ' A deleted item always goes to the delete list, even when its lookup has ModifyProperties.
         For Each CAAttachment In (From x In vmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
 
             'Items requiring Modifying
             If CAAttachment.LKContactActivityAttachmentViewModel IsNot Nothing AndAlso
-               CAAttachment.LKContactActivityAttachmentViewModel.ModifyProperties Then
+               CAAttachment.LKContactActivityAttachmentViewModel.ModifyProperties AndAlso Not CAAttachment.ItemModelBase.IsDeleted Then
 
                 Dim syncContactActivityAttachmentModel = New syncContactActivityAttachmentModel
 
