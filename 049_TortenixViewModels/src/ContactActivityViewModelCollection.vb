@@ -258,13 +258,13 @@ Public Class ContactActivityViewModelCollection
         'Update Children that are not Added to the DB
         Dim ContactActivityModelList As New List(Of syncContactActivityModel)
         Dim ContactActivityDeletedIDList As New List(Of Guid)
-        ' Each pending item goes to at most one of two lists. Items whose lookup allows
-        ' ModifyProperties go to the sync list, even if deleted. Other deleted items go to the
-        ' delete list, and the rest go to neither.
+        ' Each pending item goes to at most one of two lists. Deleted items go to the delete
+        ' list; other items whose lookup allows ModifyProperties go to the sync list, and the
+        ' rest go to neither.
         Using enumerator = vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted).GetEnumerator
             While enumerator.MoveNext
                 Dim ContactActivityViewModel = enumerator.Current
-                If ContactActivityViewModel.LKContactActivityViewModel IsNot Nothing AndAlso ContactActivityViewModel.LKContactActivityViewModel.ModifyProperties Then
+                If ContactActivityViewModel.LKContactActivityViewModel IsNot Nothing AndAlso ContactActivityViewModel.LKContactActivityViewModel.ModifyProperties AndAlso Not ContactActivityViewModel.ItemModelBase.IsDeleted Then
                     Dim ContactActivityModel As New syncContactActivityModel
                     With ContactActivityModel
                         .ContactActivity = ContactActivityViewModel.ContactActivity
