@@ -247,66 +247,66 @@ Public Class ContactConsentViewModelCollection
         Dim ServerReply As New ServerReplyContext
         Using ContactConsentProxy As New ContactConsentProxy
 
-        Dim MyModelListToSync As New List(Of syncContactConsentModel)
-        Dim MyModelIDListToSync As New List(Of Guid)
+            Dim MyModelListToSync As New List(Of syncContactConsentModel)
+            Dim MyModelIDListToSync As New List(Of Guid)
 
-        For Each ItemListItem In Me.vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
-            ' An item with a lookup row marked ModifyProperties goes to the update sync list even
-            ' if it is also deleted. Only the other deleted items go to the delete list.
-            If ItemListItem.LKContactConsentViewModel IsNot Nothing AndAlso ItemListItem.LKContactConsentViewModel.ModifyProperties Then
-                Dim MySyncObject As New syncContactConsentModel
-                With MySyncObject
-                    .ContactConsent = ItemListItem.ContactConsent
-                    .ContactID = ItemListItem.ContactID
-                    .ConsentQuestion = ItemListItem.ConsentQuestion
-                    .ConsentDate = ItemListItem.ConsentDate
-                    .ConsentGiven = ItemListItem.ConsentGiven
-                End With
-                MyModelListToSync.Add(MySyncObject)
-            Else
-                If ItemListItem.ItemModelBase.IsDeleted = True Then
-                    MyModelIDListToSync.Add(ItemListItem.ContactConsent)
+            For Each ItemListItem In Me.vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
+                ' A deleted item always goes to the delete list; other items with a lookup row marked
+                ' ModifyProperties go to the update sync list.
+                If ItemListItem.LKContactConsentViewModel IsNot Nothing AndAlso ItemListItem.LKContactConsentViewModel.ModifyProperties AndAlso Not ItemListItem.ItemModelBase.IsDeleted Then
+                    Dim MySyncObject As New syncContactConsentModel
+                    With MySyncObject
+                        .ContactConsent = ItemListItem.ContactConsent
+                        .ContactID = ItemListItem.ContactID
+                        .ConsentQuestion = ItemListItem.ConsentQuestion
+                        .ConsentDate = ItemListItem.ConsentDate
+                        .ConsentGiven = ItemListItem.ConsentGiven
+                    End With
+                    MyModelListToSync.Add(MySyncObject)
+                Else
+                    If ItemListItem.ItemModelBase.IsDeleted = True Then
+                        MyModelIDListToSync.Add(ItemListItem.ContactConsent)
+                    End If
+                End If
+
+            Next
+            If MyModelListToSync.Count > 0 Then
+                ' The steps run in order: update sync, delete sync, then the full model update. Any
+                ' failure returns at once, which skips the later steps and the progress count.
+                ServerReply = Await ContactConsentProxy.UpdateContactConsentListToSyncAsync(True, MyModelListToSync, False)
+                If ServerReply.Success = False Then
+                    Return ServerReply
                 End If
             End If
-
-        Next
-        If MyModelListToSync.Count > 0 Then
-            ' The steps run in order: update sync, delete sync, then the full model update. Any
-            ' failure returns at once, which skips the later steps and the progress count.
-            ServerReply = Await ContactConsentProxy.UpdateContactConsentListToSyncAsync(True, MyModelListToSync, False)
-            If ServerReply.Success = False Then
-                Return ServerReply
+            If MyModelIDListToSync.Count > 0 Then
+                ServerReply = Await ContactConsentProxy.DeleteContactConsentListToSyncAsync(True, MyModelIDListToSync, False)
+                If ServerReply.Success = False Then
+                    Return ServerReply
+                End If
             End If
-        End If
-        If MyModelIDListToSync.Count > 0 Then
-            ServerReply = Await ContactConsentProxy.DeleteContactConsentListToSyncAsync(True, MyModelIDListToSync, False)
-            If ServerReply.Success = False Then
-                Return ServerReply
-            End If
-        End If
-        ' Deleted items are included here as well, because IsAddedOrModifiedOrDeleted covers them.
-        Dim MyModelList As List(Of ContactConsentModel) = (From ContactConsentViewModel In Me.vmList Where ContactConsentViewModel.ItemModelBase IsNot Nothing AndAlso ContactConsentViewModel.ItemModelBase.IsAddedOrModifiedOrDeleted Select ContactConsentViewModel.ItemModel).ToList
-        If MyModelList.Count > 0 Then
-            ServerReply = Await ContactConsentProxy.UpdateContactConsentListAsync(MyModelList, False)
-            If ServerReply.Success Then
+            ' Deleted items are included here as well, because IsAddedOrModifiedOrDeleted covers them.
+            Dim MyModelList As List(Of ContactConsentModel) = (From ContactConsentViewModel In Me.vmList Where ContactConsentViewModel.ItemModelBase IsNot Nothing AndAlso ContactConsentViewModel.ItemModelBase.IsAddedOrModifiedOrDeleted Select ContactConsentViewModel.ItemModel).ToList
+            If MyModelList.Count > 0 Then
+                ServerReply = Await ContactConsentProxy.UpdateContactConsentListAsync(MyModelList, False)
+                If ServerReply.Success Then
 
-                For Each ItemListItem In Me.vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModified)
-                    ' After a successful save, each added or changed item's lookup row is fetched
-                    ' again so its displayed values come from the server.
-                    Dim MyLKReply = Await ContactConsentProxy.ContactConsentLookupItemAsync(ItemListItem.ContactConsent, False)
-                    If MyLKReply.Success Then
-                        If ItemListItem.LKContactConsentViewModel IsNot Nothing Then
-                            ItemListItem.LKContactConsentViewModel.LKContactConsentModel = MyLKReply.Model
+                    For Each ItemListItem In Me.vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModified)
+                        ' After a successful save, each added or changed item's lookup row is fetched
+                        ' again so its displayed values come from the server.
+                        Dim MyLKReply = Await ContactConsentProxy.ContactConsentLookupItemAsync(ItemListItem.ContactConsent, False)
+                        If MyLKReply.Success Then
+                            If ItemListItem.LKContactConsentViewModel IsNot Nothing Then
+                                ItemListItem.LKContactConsentViewModel.LKContactConsentModel = MyLKReply.Model
+                            End If
                         End If
-                    End If
-                Next
-            End If
+                    Next
+                End If
 
-            ' Progress is counted whenever models were sent, even if that last update failed.
-            If ParentRecordCardViewModel IsNot Nothing Then
-                ParentRecordCardViewModel.UpdateProgress += 1
+                ' Progress is counted whenever models were sent, even if that last update failed.
+                If ParentRecordCardViewModel IsNot Nothing Then
+                    ParentRecordCardViewModel.UpdateProgress += 1
+                End If
             End If
-        End If
         End Using
 
         Return ServerReply
