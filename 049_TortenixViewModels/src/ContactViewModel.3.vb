@@ -97,7 +97,6 @@ Public Property ZendevioContactID_IsChecked As Boolean
       If Value = False Then
           ZendevioContactID = Nothing         
       Else
-          ZendevioContactID = Nothing         
       End If
       RaisePropertyChanged("ZendevioContactID_IsChecked")
       RaisePropertyChanged("ZendevioContactID_Visible")
