@@ -790,7 +790,6 @@ Partial Public Class DLInvoiceLineViewModel
             If Not value Then
                 SourceID = Nothing
             Else
-                SourceID = Nothing
             End If
             RaisePropertyChanged("SourceID_IsChecked")
             RaisePropertyChanged("SourceID_Visible")
