@@ -473,6 +473,7 @@ Partial Public Class ConfigurationViewModel
         ' The cached item is reused while its ID still matches Language; after Language changes,
         ' the list is scanned again for the first item with that ID.
         If m_Language_LanguageLK Is Nothing OrElse m_Language_LanguageLK.ID <> Me.Language Then
+          m_Language_LanguageLK = Nothing
           For Each item As LKLanguageViewModel In LanguageLK
             If item.ID = Me.Language Then
               m_Language_LanguageLK = item
