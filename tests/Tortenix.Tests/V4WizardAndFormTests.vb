@@ -196,6 +196,53 @@ Public Class V4WizardAndFormTests
     End Sub
 
     <Fact>
+    Public Sub ReportWizard_AGroupAddedAfterASummaryGoesLastInItsLevel_AndRemovesCleanly()
+        Dim Table As New DataTable("Pupils")
+        Table.Columns.Add("Surname", GetType(String))
+        Table.Columns.Add("Lessons", GetType(Integer))
+        Table.Rows.Add("Adams", 12)
+        Dim Failure As Exception = Nothing
+
+        Dim Wizard As New Tortenix.Insight.frmReportWizard
+        Dim Tree = Function(Name As String) CType(Wizard.Controls.Find(Name, True).Single, Infragistics.Win.UltraWinTree.UltraTree)
+        Dim Click = Sub(Name As String) CType(Wizard.Controls.Find(Name, True).Single, Button).PerformClick()
+        ' The wizard's page, as Next and Previous select it; a button off the shown page takes no click.
+        Dim Page = Sub(Key As String) CType(Wizard.Controls.Find("tcWizard", True).Single, Infragistics.Win.UltraWinTabControl.UltraTabControl).Tabs(Key).Selected = True
+        WhenShown(Wizard, Sub()
+                              Try
+                                  Page("Summarized")
+                                  Tree("tvAvailableSummaryFields").Nodes("S_Lessons").Selected = True
+                                  Click("btnAddSummary")
+                                  Page("GroupColumns")
+                                  Tree("tvAvailableGroups").Nodes("G_Surname").Selected = True
+                                  Click("btnAddGroup")
+                                  Dim Root = Tree("tvSelectedSummaryFields").Nodes("__ReportSummary")
+                                  ' The group copy is the level's last child, not a summary field's child.
+                                  Assert.Equal("G_Surname", Root.Nodes(Root.Nodes.Count - 1).Key)
+                                  Assert.Equal(0, Root.Nodes(0).Nodes.Count)
+
+                                  ' With a summary at the group's level too, removing the group leaves the root's summary alone.
+                                  Page("Summarized")
+                                  Click("btnAddSummary")
+                                  Page("GroupColumns")
+                                  Tree("tvSelectedGroups").Nodes("G_Surname").Selected = True
+                                  Click("btnRemoveGroup")
+                                  Assert.Equal({"Report Summary\S_Lessons"}, Root.Nodes.Select(Function(N) N.Key))
+                              Catch Ex As Exception
+                                  Failure = Ex
+                              Finally
+                                  Toolbars(Wizard).Tools("Quit").PerformClick()
+                              End Try
+                          End Sub)
+        Try
+            Assert.Equal(DialogResult.Cancel, Wizard.NewReport(Nothing, New DataTable, Table.DefaultView, "Pupil - Lessons", "SELECT Surname, Lessons FROM Pupils"))
+            If Failure IsNot Nothing Then System.Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Failure).Throw()
+        Finally
+            Wizard.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ChartWizard_MakesAColumnChartFromATwoRowTable()
         Dim Table As New DataTable("Instruments")
         Table.Columns.Add("Instrument", GetType(String))
