@@ -14,7 +14,7 @@ Imports Zendevio.Models
 
 ' V5's jobs on the data server's stand-in, started as Startup.Main and V5's winSplash start it (the
 ' WPF windows aside): the user's rights and menu, a card's toolbar Delete, the Event card's Add and
-' mail, the manager's portal parameters card.
+' mail, the manager's portal parameters card, a contact's association deleted.
 <Collection("LocalDatabase")>
 Public Class V5JobsTests
     Implements IDisposable
@@ -256,6 +256,36 @@ Public Class V5JobsTests
                                  Return Logged IsNot Nothing AndAlso Logged.Count > 0
                              End Function, "the error log")
         Assert.Equal("The diary could not be read", Assert.Single(Logged).Message)
+        Assert.Empty(Platform.Errors)
+    End Function
+
+    ''' <summary>
+    ''' A contact card's association list reads the local cache; the card's "DeleteAssociation"
+    ''' marks the row and its lookup deleted, and the card's save (UpdateListAsync) takes it out of
+    ''' the cache as well as off the server.
+    ''' </summary>
+    <Fact>
+    Public Async Function DeletedAssociationLeavesTheLocalCache() As Task
+        Await StartAsync("Contact")
+        Dim Pupil = EnsembleViewModel.CurrentUser.UserID
+        Dim Centre = (Await New ContactProxy().ContactLookupAsync()).ModelList.Single(Function(x) x.ContactName = "Riverside Centre").ContactID
+        ' The lookup joins the job roles and personas, which the stand-in's first sync doesn't bring.
+        Assert.True(New JobRoleProxy().ValidateLocalTable().Success)
+        Assert.True(New PersonaProxy().ValidateLocalTable().Success)
+        Dim Association As New ContactAssociationModel With {.ContactAssociation = Guid.NewGuid, .ContactID = Centre, .ChildContactID = Pupil, .JobTitle = "Pupil", .Tags = ""}
+        Stored(Await New ContactAssociationProxy().UpdateContactAssociationAsync(Association))
+        Stored(Await New ContactAssociationProxy().UpdateContactAssociationToSyncAsync(True, New syncContactAssociationModel With {
+            .ContactAssociation = Association.ContactAssociation, .ContactID = Centre, .ChildContactID = Pupil, .JobTitle = "Pupil", .Tags = ""}))
+        Dim Associations As New ContactAssociationViewModelCollection With {.ContactAssociationType = ContactAssociationViewModelCollection.ContactAssociationTypeEnum.Child}
+        Stored(Await Associations.GetParentContactLookupItems(Pupil))
+        Dim Row = Assert.Single(Associations.vmList)
+
+        Stored(Await Row.GetItem(Row.ContactAssociation))
+        Row.ItemModel.MarkAllAsDeleted()
+        Row.LKContactAssociationViewModel.LKContactAssociationModel.MarkAllAsDeleted()
+        Stored(Await Associations.UpdateListAsync())
+
+        Assert.Null((Await New ContactAssociationProxy().ContactAssociationLookupItemAsync(Association.ContactAssociation)).Model)
         Assert.Empty(Platform.Errors)
     End Function
 
