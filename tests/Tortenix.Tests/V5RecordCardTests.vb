@@ -6,7 +6,8 @@ Imports Tortenix.Xperios.Core
 Imports Xunit
 
 ' V5's record card for an area (049), on 043's record-card base: a model loaded into the card and
-' its description changed there; and V5's menu (049's Menu.xml), which names the record cards.
+' its description changed there; the configuration card's email template tick box; and V5's menu
+' (049's Menu.xml), which names the record cards.
 ' The menu is MenuManager's shared state, which the Xperios console's tests also load.
 <Collection("LocalDatabase")>
 Public Class V5RecordCardTests
@@ -38,6 +39,20 @@ Public Class V5RecordCardTests
 
         Assert.Equal("North", Model.AreaDsc)
         Assert.False(Card.Modified)
+    End Sub
+
+    <Fact>
+    Public Sub TickingAnEmailTemplateBoxOnTheConfigurationCardKeepsTheTemplate()
+        Dim Template = Guid.NewGuid
+        Dim Model As New ConfigurationModel With {.EmailTemplateRefundSuccess = Template}
+        Model.AcceptAllChanges()
+        Dim Card As New ConfigurationViewModel
+        Card.ItemModel = Model
+
+        Card.EmailTemplateRefundSuccess_IsChecked = True
+
+        Assert.Equal(Template, Model.EmailTemplateRefundSuccess)
+        Assert.True(Card.EmailTemplateRefundSuccess_IsChecked)
     End Sub
 
     <Fact>
