@@ -98,7 +98,7 @@ Public Class frmFormulaEditor
                                 m_FormulaText = txtEditor.Text
                                 MyBase.DialogResult = DialogResult.OK
                             Else
-                                MyBase.DialogResult = DialogResult.Cancel
+                                MyBase.DialogResult = DialogResult.None
                                 Exit Sub
                             End If
                         ' No falls through to Close without saving, so m_FormulaText keeps the
@@ -406,6 +406,7 @@ Public Class frmFormulaEditor
                         Dim Node As Infragistics.Win.UltraWinTree.UltraTreeNode
                         Node = ReportsNode.Nodes.Add(Item.Name)
                         Node.Tag = New NodeInfo(NodeTypeEnum.SummaryField, GetType(System.Double), Item.Name)
+                        Node.SetCellValue(tvFieldExplorer.ColumnSettings.RootColumnSet.Columns(0), Item.Name)
 
                         'Add DataFieldImage
                         Node.LeftImages.Add(My.Resources.SummaryField)
@@ -413,6 +414,7 @@ Public Class frmFormulaEditor
                         Dim Node As Infragistics.Win.UltraWinTree.UltraTreeNode
                         Node = ReportsNode.Nodes.Add(Item.Name)
                         Node.Tag = New NodeInfo(NodeTypeEnum.TextField, GetType(System.String), Item.Name)
+                        Node.SetCellValue(tvFieldExplorer.ColumnSettings.RootColumnSet.Columns(0), Item.Name)
 
                         'Add DataFieldImage
                         Node.LeftImages.Add(My.Resources.TextField16)

@@ -1023,6 +1023,7 @@ Partial Public Class ActivityPlanYearViewModel
             ' The cached item is reused while its ID still equals AcademicYear. Otherwise the list
             ' is searched linearly and the first match is kept.
             If m_AcademicYear_AcademicYearLK Is Nothing OrElse m_AcademicYear_AcademicYearLK.ID <> AcademicYear Then
+                m_AcademicYear_AcademicYearLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each lk In ParentCollection.AcademicYearLK
                         If lk.ID = AcademicYear Then
@@ -1355,6 +1356,7 @@ Partial Public Class ActivityPlanYearViewModel
                 ' The cached item is reused while its ID matches ActivityRate. Otherwise the first
                 ' matching item in the list is taken.
                 If m_ActivityRate_ActivityRateLK Is Nothing OrElse m_ActivityRate_ActivityRateLK.ID <> ActivityRate Then
+                    m_ActivityRate_ActivityRateLK = Nothing
                     If ParentCollection IsNot Nothing Then
                         For Each lk In ParentCollection.ActivityRateLK
                             If lk.ID = ActivityRate Then
@@ -2296,8 +2298,8 @@ Partial Public Class ActivityPlanYearViewModel
         Dim UnAvailableTimes As New Dictionary(Of Guid, List(Of PupilActivityWB.UnAvailable))
         Dim selectedtimes As New List(Of PupilActivityWB.UnAvailable)
         Dim SessionList As New List(Of Integer)
-        ' Seven entries are passed, all False.
-        Dim DayList As Boolean() = {False, False, False, False, False, False, False}
+        ' Seven entries are passed, Sunday first, and all are False unless Set Day is ticked.
+        Dim DayList As Boolean() = {SetDay_IsChecked AndAlso DaySunday, SetDay_IsChecked AndAlso DayMonday, SetDay_IsChecked AndAlso DayTuesday, SetDay_IsChecked AndAlso DayWednesday, SetDay_IsChecked AndAlso DayThursday, SetDay_IsChecked AndAlso DayFriday, SetDay_IsChecked AndAlso DaySaturday}
 
         'Get Schedules
         If Term1Sessions > 0 Then SessionList.Add(Term1Sessions)

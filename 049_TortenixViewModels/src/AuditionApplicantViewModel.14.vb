@@ -64,6 +64,7 @@ Partial Public Class AuditionApplicantViewModel
             End If
           End If
           If fetchNeeded Then
+            m_InterestSource_InterestSourceLK = Nothing
             If ParentCollection Is Nothing Then
               ' The search is linear and stops at the first matching ID, so duplicate IDs
               ' resolve to the earliest entry.
@@ -245,6 +246,7 @@ Partial Public Class AuditionApplicantViewModel
             End If
           End If
           If fetchNeeded Then
+            m_AdditionalInformationForm_TortenixFormLK = Nothing
             If ParentCollection Is Nothing Then
               For Each l In TortenixFormLK
                 If l.ID = AdditionalInformationForm Then
@@ -455,6 +457,7 @@ Partial Public Class AuditionApplicantViewModel
             End If
           End If
           If fetchNeeded Then
+            m_LeaveReason_LeaveReasonLK = Nothing
             If ParentCollection Is Nothing Then
               For Each l In LeaveReasonLK
                 If l.ID = LeaveReason Then

@@ -130,13 +130,14 @@ Public Class ContactActivityAttachmentViewModelCollection
     End Function
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        ' FirstOrDefault gives Nothing when no item has this ID, and the next line dereferences
-        ' the result.
+        ' FirstOrDefault gives Nothing when no item has this ID, and then nothing is raised.
         Dim tmp = (From List In vmList Where List.ID = ID).FirstOrDefault
 
         ' An empty property name tells INotifyPropertyChanged listeners that every property of the
         ' item changed.
-        tmp.RaisePropertyChanged(String.Empty)
+        If tmp IsNot Nothing Then
+            tmp.RaisePropertyChanged(String.Empty)
+        End If
 
     End Sub
 
@@ -260,13 +261,12 @@ Public Class ContactActivityAttachmentViewModelCollection
         Dim syncContactActivityAttachmentModelList As New List(Of syncContactActivityAttachmentModel)
         Dim DeleteContactActivityAttachmentList As New List(Of Guid)
 
-        ' An item whose lookup has ModifyProperties goes to the sync list even when it is also
-        ' deleted, because of the ElseIf order. Such an item never reaches the delete list.
+        ' A deleted item always goes to the delete list, even when its lookup has ModifyProperties.
         For Each CAAttachment In (From x In vmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
 
             'Items requiring Modifying
             If CAAttachment.LKContactActivityAttachmentViewModel IsNot Nothing AndAlso
-               CAAttachment.LKContactActivityAttachmentViewModel.ModifyProperties Then
+               CAAttachment.LKContactActivityAttachmentViewModel.ModifyProperties AndAlso Not CAAttachment.ItemModelBase.IsDeleted Then
 
                 Dim syncContactActivityAttachmentModel = New syncContactActivityAttachmentModel
 
