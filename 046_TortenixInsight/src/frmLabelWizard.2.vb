@@ -472,8 +472,6 @@ Partial Public Class frmLabelWizard : Inherits CoreV4.frmBase
             AnalysisFieldSelect.LoadNameAddressFields(.LabelDesign.Lines)
             AnalysisFieldSelectOrderBy.LoadOrderByFields(.LabelDesign.OrderBy)
         End With
-        ' Setting the style above may have attached the handlers again, so take them off once more.
-        RemoveLabelSizeHandlers()
         AddLabelSizeHandlers()
     End Sub
 

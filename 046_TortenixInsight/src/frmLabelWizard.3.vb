@@ -85,8 +85,6 @@ Partial Public Class frmLabelWizard
         ' The sheet no longer matches a named style, so the style drops to "Custom".
         Me.cboLabelStyle.Text = "Custom"
 
-        ' The style handler may have attached the handlers again, so take them off once more.
-        RemoveLabelSizeHandlers()
         AddLabelSizeHandlers()
     End Sub
 
@@ -102,9 +100,10 @@ Partial Public Class frmLabelWizard
 
     ''' <summary>
     ''' Keep this list identical to RemoveLabelSizeHandlers, or a handler is left attached or added
-    ''' twice.
+    ''' twice. Any set still attached (a style change attaches one) is taken off first.
     ''' </summary>
     Private Sub AddLabelSizeHandlers()
+        RemoveLabelSizeHandlers()
         AddHandler Me.cboLabelPageSize.SelectedIndexChanged, AddressOf cboLabelPageSize_SelectedIndexChanged
         AddHandler Me.txtLabelPageLeftMargin.ValueChanged, AddressOf StandardLabelChanged
         AddHandler Me.txtLabelPageTopMargin.ValueChanged, AddressOf StandardLabelChanged
