@@ -24,14 +24,7 @@ Partial Public Class frmAnalysis
                 Dim Analysis As AnalysisDataCollection = Workspace.tcWorkspace.SelectedTab.TabPage.Controls.Item(0)
                 ' The form's handlers are attached before DefineReport, so events raised while the
                 ' definition is built and displayed already reach this form.
-                RemoveHandler Analysis.DefinitionDesignModified, AddressOf AnalysisDataCollection_DefinitionDesignModified
-                RemoveHandler Analysis.DefinitionDesignSelectedObjectsChanged, AddressOf AnalysisDataCollection_DefinitionDesignSelectedObjectsChanged
-                RemoveHandler Analysis.DefinitionDesignFieldExplorerSelected, AddressOf AnalysisDataCollection_DefinitionDesignUIToolBoxItemSelected
-                RemoveHandler Analysis.DataRead, AddressOf AnalysisDataCollection_DataRead
-                RemoveHandler Analysis.PrintProgress, AddressOf AnalysisDataCollection_PrintProgress
-                RemoveHandler Analysis.CurrentPageChanged, AddressOf AnalysisDataCollection_CurrentPageChanged
-                RemoveHandler Analysis.DefinitionDesignUIElementMouseOver, AddressOf AnalysisDataCollection_DefinitionDesignUIElementMouseOver
-                RemoveHandler Analysis.MouseClicked, AddressOf Workspace_MouseClicked
+                DetachAnalysisHandlers(Analysis)
                 AddHandler Analysis.DefinitionDesignModified, AddressOf AnalysisDataCollection_DefinitionDesignModified
                 AddHandler Analysis.DefinitionDesignSelectedObjectsChanged, AddressOf AnalysisDataCollection_DefinitionDesignSelectedObjectsChanged
                 AddHandler Analysis.DefinitionDesignFieldExplorerSelected, AddressOf AnalysisDataCollection_DefinitionDesignUIToolBoxItemSelected
@@ -75,14 +68,7 @@ Partial Public Class frmAnalysis
                 If Analysis.dgAnalysis.DataSource Is Nothing Then
                     MessageBox.Show("Please wait for your selected data to be read before selecting this option", "Produce Letters")
                 Else
-                    RemoveHandler Analysis.DefinitionDesignModified, AddressOf AnalysisDataCollection_DefinitionDesignModified
-                    RemoveHandler Analysis.DefinitionDesignSelectedObjectsChanged, AddressOf AnalysisDataCollection_DefinitionDesignSelectedObjectsChanged
-                    RemoveHandler Analysis.DefinitionDesignFieldExplorerSelected, AddressOf AnalysisDataCollection_DefinitionDesignUIToolBoxItemSelected
-                    RemoveHandler Analysis.DataRead, AddressOf AnalysisDataCollection_DataRead
-                    RemoveHandler Analysis.PrintProgress, AddressOf AnalysisDataCollection_PrintProgress
-                    RemoveHandler Analysis.CurrentPageChanged, AddressOf AnalysisDataCollection_CurrentPageChanged
-                    RemoveHandler Analysis.DefinitionDesignUIElementMouseOver, AddressOf AnalysisDataCollection_DefinitionDesignUIElementMouseOver
-                    RemoveHandler Analysis.MouseClicked, AddressOf Workspace_MouseClicked
+                    DetachAnalysisHandlers(Analysis)
                     AddHandler Analysis.DefinitionDesignModified, AddressOf AnalysisDataCollection_DefinitionDesignModified
                     AddHandler Analysis.DefinitionDesignSelectedObjectsChanged, AddressOf AnalysisDataCollection_DefinitionDesignSelectedObjectsChanged
                     AddHandler Analysis.DefinitionDesignFieldExplorerSelected, AddressOf AnalysisDataCollection_DefinitionDesignUIToolBoxItemSelected
@@ -462,5 +448,20 @@ ExitEdit:
                 Return False
         End Select
     End Function
+
+    ''' <summary>
+    ''' Takes the form's handlers off the data collection, so attaching them again on a later run
+    ''' leaves each one attached once.
+    ''' </summary>
+    Private Sub DetachAnalysisHandlers(Analysis As AnalysisDataCollection)
+        RemoveHandler Analysis.DefinitionDesignModified, AddressOf AnalysisDataCollection_DefinitionDesignModified
+        RemoveHandler Analysis.DefinitionDesignSelectedObjectsChanged, AddressOf AnalysisDataCollection_DefinitionDesignSelectedObjectsChanged
+        RemoveHandler Analysis.DefinitionDesignFieldExplorerSelected, AddressOf AnalysisDataCollection_DefinitionDesignUIToolBoxItemSelected
+        RemoveHandler Analysis.DataRead, AddressOf AnalysisDataCollection_DataRead
+        RemoveHandler Analysis.PrintProgress, AddressOf AnalysisDataCollection_PrintProgress
+        RemoveHandler Analysis.CurrentPageChanged, AddressOf AnalysisDataCollection_CurrentPageChanged
+        RemoveHandler Analysis.DefinitionDesignUIElementMouseOver, AddressOf AnalysisDataCollection_DefinitionDesignUIElementMouseOver
+        RemoveHandler Analysis.MouseClicked, AddressOf Workspace_MouseClicked
+    End Sub
 
 End Class
