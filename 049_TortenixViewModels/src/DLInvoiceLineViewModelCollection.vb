@@ -636,11 +636,11 @@ Public Class DLInvoiceLineViewModelCollection
         ' Lines whose ItemModelBase is Nothing never reach the server. GetLookupItems creates
         ' lines like this.
         For Each DLInvoiceLineViewModel In (From ViewModel As DLInvoiceLineViewModel In vmList Where ViewModel.ItemModelBase IsNot Nothing AndAlso ViewModel.ItemModelBase.IsAddedOrModifiedOrDeleted)
-            ' A line goes to the sync upsert list only when it has a lookup view model with
-            ' ModifyProperties set. A deleted line that meets this test is sent as an upsert, not
-            ' as a delete. A changed line that meets neither test is left out of both sync lists
+            ' A line goes to the sync upsert list only when it is not deleted and has a lookup view
+            ' model with ModifyProperties set. A deleted line is always sent as a delete. A changed
+            ' line that meets neither test is left out of both sync lists
             ' but is still sent in the full update below.
-            If DLInvoiceLineViewModel.LKDLInvoiceLineViewModel IsNot Nothing AndAlso DLInvoiceLineViewModel.LKDLInvoiceLineViewModel.ModifyProperties Then
+            If DLInvoiceLineViewModel.LKDLInvoiceLineViewModel IsNot Nothing AndAlso DLInvoiceLineViewModel.LKDLInvoiceLineViewModel.ModifyProperties AndAlso Not DLInvoiceLineViewModel.ItemModelBase.IsDeleted Then
                 Dim item As New syncDLInvoiceLineModel
                 With item
                     .TransLineID = DLInvoiceLineViewModel.TransLineID
