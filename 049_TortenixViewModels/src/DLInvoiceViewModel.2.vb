@@ -29,7 +29,7 @@ Partial Public Class DLInvoiceViewModel
                 ' Checking with no available academic years only shows a message, and
                 ' AcademicYear keeps its current value. Otherwise the first available year is
                 ' selected by default.
-                If AvailableAcademicYearLK.Count = 0 Then
+                If AvailableAcademicYearLK Is Nothing OrElse AvailableAcademicYearLK.Count = 0 Then
                     BaseViewModel.DisplayMessage("Select " & AcademicYear_Label, "No '" & AcademicYear_Label & "s' found. Please close this form and define at least one '" & AcademicYear_Label & "' in order to select this option")
                 Else
                     AcademicYear_AcademicYearLK = AvailableAcademicYearLK(0)
