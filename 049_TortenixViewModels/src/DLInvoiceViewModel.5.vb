@@ -164,11 +164,11 @@ Partial Public Class DLInvoiceViewModel
   Public ReadOnly Property Payments As Decimal
     Get
       If Debtor_SelectLedgerViewModelCollection Is Nothing Then Return 0
-      ' VB's And binds tighter than Or, so this reads as Receipt Or (Refund And Status "A").
-      ' Receipts count at any status, but refunds count only at status "A". Unlike NettPayments,
+      ' VB's And binds tighter than Or, so the type tests are grouped before the status test.
+      ' Receipts and refunds count only at status "A". Unlike NettPayments,
       ' this sums TransValue rather than RequestedValue.
       Return Debtor_SelectLedgerViewModelCollection.vmFilteredList _
-                  .Where(Function(x) x.TransType = TransTypeEnum.enumDebtorReceipt Or x.TransType = TransTypeEnum.enumDebtorRefund And x.Status = "A").Sum(Function(x) x.TransValue)
+                  .Where(Function(x) (x.TransType = TransTypeEnum.enumDebtorReceipt Or x.TransType = TransTypeEnum.enumDebtorRefund) And x.Status = "A").Sum(Function(x) x.TransValue)
     End Get
   End Property
 
