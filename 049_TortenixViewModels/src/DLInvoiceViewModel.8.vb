@@ -59,14 +59,16 @@ Partial Public Class DLInvoiceViewModel
             If ChangePropertyValue(m_LedgerIsExpanded, value) Then
                 RaisePropertyChanged("LedgerIsExpanded")
                 ParentCollection.ParentRecordCardViewModel.RefreshToolBar()
-                ' The load is not awaited, so focus is set below before the ledger has
-                ' finished loading. It reloads on every toggle, including collapse.
+                ' The load is not awaited, so focus is set below only when the ledger
+                ' collection already exists. It reloads on every toggle, including collapse.
                 Dim tmp = Task.Run(
                 Async Function()
                     Await LoadAssociatedTransactionsAsync()
                 End Function)
 
-                ParentRecordCardViewModel.FocusedViewModel = Me.Debtor_SelectLedgerViewModelCollection.CurrentListViewModel
+                If Me.Debtor_SelectLedgerViewModelCollection IsNot Nothing Then
+                    ParentRecordCardViewModel.FocusedViewModel = Me.Debtor_SelectLedgerViewModelCollection.CurrentListViewModel
+                End If
             End If
         End Set
     End Property
