@@ -610,11 +610,11 @@ Public Class DLInvoiceViewModelCollection
         Dim DeleteList As New List(Of Guid)
         For Each ItemViewModel As DLInvoiceViewModel In vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
 
-            ' An item takes the sync path only when it has a lookup view model with
-            ' ModifyProperties set. Only items outside that path can go to DeleteList. A
-            ' deleted item on the sync path is therefore sent as a sync record rather than a
-            ' sync deletion.
-            Select Case ItemViewModel.LKDLInvoiceViewModel IsNot Nothing AndAlso ItemViewModel.LKDLInvoiceViewModel.ModifyProperties
+            ' An item takes the sync path only when it is not deleted and has a lookup view
+            ' model with ModifyProperties set. Only items outside that path can go to
+            ' DeleteList. A deleted item is therefore sent as a sync deletion rather than a
+            ' sync record.
+            Select Case Not ItemViewModel.ItemModelBase.IsDeleted AndAlso ItemViewModel.LKDLInvoiceViewModel IsNot Nothing AndAlso ItemViewModel.LKDLInvoiceViewModel.ModifyProperties
                 Case True
 
                     '''Create SyncModel
