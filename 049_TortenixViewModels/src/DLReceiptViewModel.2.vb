@@ -897,9 +897,13 @@ Partial Public Class DLReceiptViewModel
             ' already matches, it is served as is and no load starts.
             If InvoiceTransID <> Nothing AndAlso Not (Not m_InvoiceTransID_DLInvoiceLK Is Nothing AndAlso m_InvoiceTransID_DLInvoiceLK.ID = InvoiceTransID) Then
                 ' The load task is neither awaited nor kept, so this getter never blocks.
-                ' Nothing here sees the task's result or any exception it throws.
+                ' Any exception the load throws is caught and shown as an error message.
                 Task.Run(Async Function() As Task
-                             Await InvoiceTransID_DLInvoice_GetAsync()
+                             Try
+                                 Await InvoiceTransID_DLInvoice_GetAsync()
+                             Catch ex As Exception
+                                 BaseViewModel.DisplayErrorMessage("Lookup DLInvoice", ex)
+                             End Try
                          End Function)
             End If
             ' This returns whatever is cached right now. On the first read after the ID
