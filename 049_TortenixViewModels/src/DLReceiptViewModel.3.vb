@@ -452,12 +452,10 @@ Partial Public Class DLReceiptViewModel
             ' With no key, nothing is fetched and the last cached item is returned as it stands;
             ' it is not cleared.
             If CardTransaction IsNot Nothing Then
-                ' The lookup is started on a background task and not awaited, so this read returns
-                ' the earlier cached item, or Nothing on first use. The fetched item only appears
-                ' on a later read, and every read made while the cached ID still differs from the
-                ' key starts another fetch.
+                ' The lookup is fetched here, before returning, whenever the cached ID differs
+                ' from the key, so this read returns the item for the current key.
                 If m_CardTransaction_CardTransactionLK Is Nothing OrElse m_CardTransaction_CardTransactionLK.ID <> CardTransaction Then _
-                    Task.Run(Sub() m_CardTransaction_CardTransactionLK = GetComboLookup(Of LKCardTransactionViewModel)(CardTransaction))
+                    m_CardTransaction_CardTransactionLK = GetComboLookup(Of LKCardTransactionViewModel)(CardTransaction)
             End If
             Return m_CardTransaction_CardTransactionLK
         End Get
@@ -483,8 +481,7 @@ Partial Public Class DLReceiptViewModel
     Public ReadOnly Property CardTransaction_DisplayName As String
         Get
             If Bootstrapper.isDesignMode Then Return "(DisplayName)"
-            ' This goes through the lookup getter, so it can start a fetch and returns Nothing
-            ' until a fetched item has been cached.
+            ' This goes through the lookup getter, so it can start a fetch.
             Return CardTransaction_CardTransactionLK?.DisplayName
         End Get
     End Property

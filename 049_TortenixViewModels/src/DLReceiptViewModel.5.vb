@@ -201,8 +201,8 @@ Partial Public Class DLReceiptViewModel
 
     ''' <summary>
     ''' Fetches the lookup row for a key and wraps it in its lookup view model. It waits for the
-    ''' reply, as its caller runs it on a worker task. Nothing when the key is empty, the fetch
-    ''' fails or no row is found.
+    ''' reply, so the getter that calls it returns the fetched item. Nothing when the key is
+    ''' empty, the fetch fails or no row is found.
     ''' </summary>
     Private Function GetComboLookup(Of T As Class)(ID As Guid?) As T
         If Not ID.HasValue Then Return Nothing
