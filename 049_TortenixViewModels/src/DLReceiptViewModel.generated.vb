@@ -52,7 +52,7 @@ Partial Public Class DLReceiptViewModel
       ' A cached card payment is kept when CardTransaction is Nothing.
       needLoad = (m_ID_new.HasValue AndAlso m_ID <> m_ID_new.Value)
     Else
-      needLoad = True
+      needLoad = Me.CardTransaction.HasValue
     End If
     If needLoad Then
       Dim proxy As New Tortenix.DataProxy.CardTransactionProxy
