@@ -187,7 +187,7 @@ Partial Public Class DLRefundViewModel
             Else
                 ' With no selectable user the message is shown and AuthorisedBy stays unset,
                 ' so IsChecked still reads False afterwards.
-                If AvailableUserLK.Count = 0 Then
+                If AvailableUserLK Is Nothing OrElse AvailableUserLK.Count = 0 Then
                     DisplayMessage("Select " & AuthorisedBy_Label, "No 'Users' found. Please close this form and define at least one 'User' in order to select this option")
                 Else
                     ' Checking the box defaults the authoriser to the first available user.
