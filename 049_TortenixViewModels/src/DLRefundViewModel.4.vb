@@ -498,6 +498,7 @@ Partial Public Class DLRefundViewModel
                 ' linear and the first user with a matching ID wins, so a later duplicate ID is
                 ' never reached.
                 If m_CreatedBy_UserLK Is Nothing OrElse m_CreatedBy_UserLK.ID <> CreatedBy Then
+                    m_CreatedBy_UserLK = Nothing
                     ' Attached items search the parent collection's shared user list. Detached
                     ' items search their own UserLK list.
                     If ParentCollection IsNot Nothing Then
