@@ -35,7 +35,11 @@ Partial Public Class DLRefundViewModel
             ' The backing field is replaced and the event raised only when ChangePropertyValue
             ' reports a change.
             If ChangePropertyValue(Of Debtor_SelectLedgerViewModelCollection)(m_DLInvoice_SelectAllocatedTransactionsViewModelCollection, value, "") Then
-                RaisePropertyChanged("DLInvoice_SelectAllocatedTransactionsViewModelCollection")
+                RaisePropertyChanged("Debtor_SelectLedgerViewModelCollection")
+                RaisePropertyChanged("AvailableRefundType")
+                RaisePropertyChanged("TotalReceiptValue_Formatted")
+                RaisePropertyChanged("TotalCreditValue_Formatted")
+                RaisePropertyChanged("NettValue_Formatted")
             End If
         End Set
     End Property
@@ -205,7 +209,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property InvoiceTransDate_Label As String
         Get
 
-            Return Language.GetLanguageString("InvoiceTransDate_Label", "Invoice No : ")
+            Return Language.GetLanguageString("InvoiceTransDate_Label", "Invoice Date : ")
 
         End Get
     End Property
@@ -213,7 +217,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property InvoiceTransNo_Label As String
         Get
 
-            Return Language.GetLanguageString("InvoiceTransNo_Label", "Invoice Date : ")
+            Return Language.GetLanguageString("InvoiceTransNo_Label", "Invoice No : ")
 
         End Get
     End Property
