@@ -86,7 +86,7 @@ Partial Public Class DLRefundViewModel
     Public Overrides Async Function LoadLookups() As Task(Of Boolean)
         If Not Me.LookupsLoaded Then
             ' The flag is set before the await, so a call made while loading returns without
-            ' starting a second load. After a failed load, later calls still skip loading.
+            ' starting a second load. After a failed load, the flag is cleared so a later call loads again.
             Me.LookupsLoaded = True
 
             'Populate User LK
@@ -103,6 +103,8 @@ Partial Public Class DLRefundViewModel
             Else
                 ' UserLK is always assigned a list, which is empty when the lookup fails.
                 Me.UserLK = New List(Of LKUserViewModel)
+                Me.LookupsLoaded = False
+                BaseViewModel.DisplayErrorMessage("Lookup User", loReply.ErrorContext, Nothing)
             End If
 
             Me.RaisePropertyChanged(NameOf(DLRefundViewModel.AvailableUserLK))
@@ -112,7 +114,7 @@ Partial Public Class DLRefundViewModel
 
         End If
 
-        Return True
+        Return Me.LookupsLoaded
 
     End Function
 
