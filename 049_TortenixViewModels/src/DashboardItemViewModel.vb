@@ -586,6 +586,7 @@ Public Class DashboardItemViewModel
             ' The cached row is reused only while its ID equals QueryID. Changing QueryID triggers
             ' a fresh linear search of QueryLK.
             If m_QueryID_QueryLK Is Nothing OrElse (m_QueryID_QueryLK.ID <> QueryID) Then
+                m_QueryID_QueryLK = Nothing
                 'Find Lookup Value
                 For Each value In QueryLK
                     If value.ID = QueryID Then
@@ -1005,8 +1006,10 @@ Public Class DashboardItemViewModel
             Dim LK As Tortenix.Models.LKDashboardItemModel
             If LKDashboardItemViewModelCollection IsNot Nothing Then
                 v = LKDashboardItemViewModelCollection.vmLK.Where(Function(x) x.ID = DashBoardItem).FirstOrDefault
-                LK = v.LKDashboardItemModel
-                LKDashboardItemViewModelCollection.vmLK.Remove(v)
+                If v IsNot Nothing Then
+                    LK = v.LKDashboardItemModel
+                    LKDashboardItemViewModelCollection.vmLK.Remove(v)
+                End If
             End If
 
             ' The delete sync is sent whether or not a collection was supplied.
