@@ -618,9 +618,9 @@ Public Class DashboardPartViewModel
 		If m_DashboardItem_DashboardItemLK is Nothing OrElse m_DashboardItem_DashboardItemLK.ID <> DashboardItem Then
 			' The getter does not wait for this fetch. It returns whatever is cached now, which is
 			' Nothing on first use. The loaded entry reaches bindings later through the
-			' "DashboardItem_DashboardItemLK" and "DashboardItem_DisplayName" notifications. Every
-			' DashboardItem_* property reads through this getter, so any of them can start the
-			' same check.
+			' notifications that EnsureDashboardItem_DashboardItemLKLoaded raises for every
+			' property. Every DashboardItem_* property reads through this getter, so any of them
+			' can start the same check.
 			Task.Run(Function() EnsureDashboardItem_DashboardItemLKLoaded())
 		End If
 		End If
@@ -1057,6 +1057,7 @@ Public Class DashboardPartViewModel
             ' repeated reads for the same user cost no scan.
             If m_UserID_UserLK Is Nothing OrElse _
                 m_UserID_UserLK.ID <> UserID Then 
+                m_UserID_UserLK = Nothing
                 ' Attached parts share the collection's list; a standalone part searches its own.
                 If ParentCollection IsNot Nothing Then 
                 	For Each vm As LKUserViewModel In ParentCollection.UserLK
@@ -1696,6 +1697,7 @@ Public Class DashboardPartViewModel
 		Else
             If m_QueryPredicateID_QueryPredicateLK Is Nothing OrElse _
                 m_QueryPredicateID_QueryPredicateLK.ID <> QueryPredicateID Then 
+                m_QueryPredicateID_QueryPredicateLK = Nothing
                 If ParentCollection IsNot Nothing Then 
                 	For Each vm As LKQueryPredicateViewModel In ParentCollection.QueryPredicateLK
 						If vm.ID = QueryPredicateID Then
@@ -1951,6 +1953,7 @@ Public Class DashboardPartViewModel
 				m_DashboardItem_DashboardItemLK = New LKDashboardItemViewModel() With {.LKDashboardItemModel = result.Model}
         		RaisePropertyChanged("DashboardItem_DashboardItemLK")
 				RaisePropertyChanged("DashboardItem_DisplayName")
+				RaisePropertyChanged("")
 		        ' LookupPopulated runs after the cache is replaced, so it sees the new entry.
 		        LookupPopulated("DashboardItem_DashboardItemLK")
         	End If
