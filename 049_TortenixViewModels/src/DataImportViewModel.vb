@@ -493,14 +493,16 @@ Public Class DataImportViewModel
                 Case ImportStageEnum.SelectTemplates
                     Return True
                 Case ImportStageEnum.Validate
-                    ' Next stays hidden at Validate until at least one sheet exists and no sheet
-                    ' reports issues. ValidateData raises NextVisible again once its tasks finish,
-                    ' so the button appears only after validation completes.
+                    ' Next stays hidden at Validate until at least one sheet exists, no sheet
+                    ' reports issues and every open sheet has passed validation. A sheet that failed
+                    ' to open is never validated, so it does not hold Next back. ValidateData raises
+                    ' NextVisible again once its tasks finish, so the button appears only after
+                    ' validation completes.
                     If ImportSpreadSheets.Count = 0 Then
                         Return False
                     Else
                         For Each x In ImportSpreadSheets
-                            If x.IssuesFound > 0 Then Return False
+                            If x.IssuesFound > 0 OrElse (x.IsOpen AndAlso x.ValidationPassed = False) Then Return False
                         Next
                         Return True
                     End If
@@ -756,7 +758,12 @@ Public Class DataImportViewModel
                 ' The work runs on a background task and the command returns at once. Progress
                 ' messages are announced only after ValidateData has finished.
                 Task.Run(Async Function()
-                             Await ValidateData()
+                             Try
+                                 Await ValidateData()
+                             Catch ex As Exception
+                                 BaseViewModel.DisplayErrorMessage("Validation Failed", ex)
+                                 RaisePropertyChanged(NameOf(NextVisible))
+                             End Try
                              RaisePropertyChanged("ImportSpreadSheetProgressMessages")
                          End Function)
 
