@@ -1913,9 +1913,15 @@ Public Class DataPointEventViewModel
       syncData.DateTime = DateTime
       syncData.ContactID = ContactID
       syncData.DataValue = DataValue
-      ' Reading DataXML through the property can start the lazy read if it has not been loaded
-      ' yet. In that case the value sent is whatever ItemModel holds at this moment.
-      syncData.DataXML = DataXML
+      ' DataXML is sent from ItemModel when it has been loaded or edited. Otherwise the stored value
+      ' is fetched first, and nothing is sent if that fetch fails.
+      If (ItemModel.DataXML_Read OrElse ItemModel.DataXML_Modified) Then
+        syncData.DataXML = ItemModel.DataXML
+      Else
+        Dim xmlReply = Await DataPointEventProxy.GetDataPointEventDataXMLAsync(DataPointEvent, False)
+        If (xmlReply.Success = False) Then Return
+        syncData.DataXML = xmlReply.ReplyObject
+      End If
       Await DataPointEventProxy.UpdateDataPointEventToSyncAsync(True, syncData, False)
 
     ElseIf (ItemModel.WasDeleted()) Then
