@@ -66,11 +66,12 @@ Partial Public Class DatabaseManagerViewModel
                     ' This is the same "Ensemble" folder that the template exports report.
                     Dim path As String = Bootstrapper.PlatformHelper.GetApplicationDataFolder("Ensemble")
                     Dim localReply As ServerReplyContext = LocalDatabase.OpenLocalDatabase(ProxyHelper.CustomerNo, False, path)
-                    Dim reply3 As ServerReplyContext = Await EnsembleViewModel.ConsoleViewModel.InitialiseConsoleViewModel
+                    Dim reply3 As ServerReplyContext = localReply
+                    If localReply.Success Then reply3 = Await EnsembleViewModel.ConsoleViewModel.InitialiseConsoleViewModel
 
                     If Not reply3.Success Then
-                        ' A failed console start resets CustomerNo to 0, which marks that no
-                        ' database is selected.
+                        ' A failed open or console start resets CustomerNo to 0, which marks
+                        ' that no database is selected.
                         ProxyHelper.CustomerNo = 0
                         EnsembleViewModel.ConsoleViewModel.ShowMenuItems = True ' Show menu.
                     End If
