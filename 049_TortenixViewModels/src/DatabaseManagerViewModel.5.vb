@@ -142,6 +142,7 @@ Partial Public Class DatabaseManagerViewModel
 
     ' This runs only after CurrentUser is set, since rights are applied to that user.
     c = Await SetUserRights()
+    If c.Success = False Then Return c
 
     Return New ServerReplyContext
 
