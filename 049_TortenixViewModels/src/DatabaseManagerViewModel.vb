@@ -226,13 +226,15 @@ Partial Public Class DatabaseManagerViewModel
             Return ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.LocalDirect
         End Get
         Set(ByVal value As Boolean)
-            ' The assigned value is ignored: any assignment, even False, selects LocalDirect.
+            ' Assigning True selects LocalDirect; assigning False is ignored.
             ' The sibling properties are notified because all three getters read the same
             ' ProxyHelper.DataMgrInstance.
-            Me.RaisePropertyChanged("LocalDirect")
-            ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.LocalDirect
-            Me.RaisePropertyChanged("Production")
-            Me.RaisePropertyChanged("Staging")
+            If value Then
+                ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.LocalDirect
+                Me.RaisePropertyChanged("LocalDirect")
+                Me.RaisePropertyChanged("Production")
+                Me.RaisePropertyChanged("Staging")
+            End If
         End Set
     End Property
 
@@ -241,11 +243,13 @@ Partial Public Class DatabaseManagerViewModel
             Return ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.Staging
         End Get
         Set(ByVal value As Boolean)
-            ' As with LocalDirect, any assignment selects Staging regardless of the value.
-            Me.RaisePropertyChanged("Staging")
-            ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.Staging
-            Me.RaisePropertyChanged("Production")
-            Me.RaisePropertyChanged("LocalDirect")
+            ' As with LocalDirect, only an assignment of True selects Staging.
+            If value Then
+                ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.Staging
+                Me.RaisePropertyChanged("Staging")
+                Me.RaisePropertyChanged("Production")
+                Me.RaisePropertyChanged("LocalDirect")
+            End If
         End Set
     End Property
 
@@ -255,11 +259,13 @@ Partial Public Class DatabaseManagerViewModel
             Return ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.Production
         End Get
         Set(ByVal value As Boolean)
-            ' As with LocalDirect, any assignment selects Production regardless of the value.
-            Me.RaisePropertyChanged("Production")
-            ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.Production
-            Me.RaisePropertyChanged("Staging")
-            Me.RaisePropertyChanged("LocalDirect")
+            ' As with LocalDirect, only an assignment of True selects Production.
+            If value Then
+                ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.Production
+                Me.RaisePropertyChanged("Production")
+                Me.RaisePropertyChanged("Staging")
+                Me.RaisePropertyChanged("LocalDirect")
+            End If
         End Set
     End Property
 
@@ -270,10 +276,12 @@ Partial Public Class DatabaseManagerViewModel
         Set(ByVal value As Boolean)
             ' The Connector properties follow the same pattern but drive
             ' ProxyHelper.APIConnectorInstance, which is set independently of DataMgrInstance.
-            Me.RaisePropertyChanged("ConnectorLocalDirect")
-            ProxyHelper.APIConnectorInstance = DataMgrInstanceEnum.LocalDirect
-            Me.RaisePropertyChanged("ConnectorProduction")
-            Me.RaisePropertyChanged("ConnectorStaging")
+            If value Then
+                ProxyHelper.APIConnectorInstance = DataMgrInstanceEnum.LocalDirect
+                Me.RaisePropertyChanged("ConnectorLocalDirect")
+                Me.RaisePropertyChanged("ConnectorProduction")
+                Me.RaisePropertyChanged("ConnectorStaging")
+            End If
         End Set
     End Property
 
@@ -282,11 +290,13 @@ Partial Public Class DatabaseManagerViewModel
             Return ProxyHelper.APIConnectorInstance = DataMgrInstanceEnum.Staging
         End Get
         Set(ByVal value As Boolean)
-            ' Any assignment selects Staging for the API connector regardless of the value.
-            Me.RaisePropertyChanged("ConnectorStaging")
-            ProxyHelper.APIConnectorInstance = DataMgrInstanceEnum.Staging
-            Me.RaisePropertyChanged("ConnectorProduction")
-            Me.RaisePropertyChanged("ConnectorLocalDirect")
+            ' Assigning True selects Staging for the API connector; False is ignored.
+            If value Then
+                ProxyHelper.APIConnectorInstance = DataMgrInstanceEnum.Staging
+                Me.RaisePropertyChanged("ConnectorStaging")
+                Me.RaisePropertyChanged("ConnectorProduction")
+                Me.RaisePropertyChanged("ConnectorLocalDirect")
+            End If
         End Set
     End Property
 
@@ -295,11 +305,13 @@ Partial Public Class DatabaseManagerViewModel
             Return ProxyHelper.APIConnectorInstance = DataMgrInstanceEnum.Production
         End Get
         Set(ByVal value As Boolean)
-            ' Any assignment selects Production for the API connector regardless of the value.
-            Me.RaisePropertyChanged("ConnectorProduction")
-            ProxyHelper.APIConnectorInstance = DataMgrInstanceEnum.Production
-            Me.RaisePropertyChanged("ConnectorStaging")
-            Me.RaisePropertyChanged("ConnectorLocalDirect")
+            ' Assigning True selects Production for the API connector; False is ignored.
+            If value Then
+                ProxyHelper.APIConnectorInstance = DataMgrInstanceEnum.Production
+                Me.RaisePropertyChanged("ConnectorProduction")
+                Me.RaisePropertyChanged("ConnectorStaging")
+                Me.RaisePropertyChanged("ConnectorLocalDirect")
+            End If
         End Set
     End Property
 
