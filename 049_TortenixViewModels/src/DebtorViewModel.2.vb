@@ -497,9 +497,9 @@ Partial Public Class DebtorViewModel
 			retVal = GetDisplayName()
 			If retVal = "" Then
 				If LKViewModel Is Nothing Then
-					' This needs ContactViewModel to be set, and the constructor creates it only
-					' when IncludeContact is True. A Nothing contact name becomes an empty string.
-					retVal = If(ContactViewModel.ContactName Is Nothing, "", ContactViewModel.ContactName)
+					' The constructor creates ContactViewModel only when IncludeContact is True. A
+					' missing contact or a Nothing contact name becomes an empty string.
+					retVal = If(ContactViewModel Is Nothing OrElse ContactViewModel.ContactName Is Nothing, "", ContactViewModel.ContactName)
 					' Fallback when ReferenceTypeForeignKey = "" 
 					If retVal = "" AndAlso ItemModel IsNot Nothing AndAlso ItemModel.IsAdded() Then
 						retVal = "Adding New Record"
