@@ -240,7 +240,7 @@ Partial Public Class DebtorViewModel
 		Select Case PropertyName
 			Case "DDSortCode" : FormattedValue = "Sort Code" : Return True
 			Case "DDAccountNo" : FormattedValue = "Account No" : Return True
-			Case "AccountName" : FormattedValue = "Account Name" : Return True
+			Case "DDAccountName" : FormattedValue = "Account Name" : Return True
 			Case "DDAmount" : FormattedValue = "Monthly Amount" : Return True
 			Case "DDRef" : FormattedValue = "Direct Debit Ref" : Return True
 			Case "NationalityCode" : FormattedValue = "Nationality" : Return True
@@ -273,6 +273,8 @@ Partial Public Class DebtorViewModel
 
 				RaisePropertyChanged("WebSiteURL_Visible")
 				RaisePropertyChanged("BusinessType_Visible")
+				RaisePropertyChanged("FaxNo_Visible")
+				RaisePropertyChanged("GiftAidAgreementDate_Visible")
 			Case "DebtAllowanceDate_IsChecked"
 				' Unticking the allowance clears the notes as well as hiding them, so hidden notes
 				' are not kept on the record.
