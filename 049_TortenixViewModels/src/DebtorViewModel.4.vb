@@ -29,33 +29,34 @@ Partial Public Class DebtorViewModel
                 ' We should do a BeforeGetItem
                 .BeforeGetItem()
 
-                Dim DebtorProxy As New DebtorProxy
-                Dim replyContext As ServerModelReplyContext(Of DebtorModel)
+                Using DebtorProxy As New DebtorProxy
+                    Dim replyContext As ServerModelReplyContext(Of DebtorModel)
 
-                replyContext = Await DebtorProxy.GetDebtorAsync(.ID, .IncludeContact, False)
-                If replyContext.Success Then
-                    ' A successful reply with no model is turned into a not-found failure.
-                    If replyContext.Model Is Nothing Then
-                        With replyContext
-                            .ResultInformation = ""
-                            .Success = False
-                            .ErrorContext = New ErrorContext(String.Format("Debtor with ID {0} not found", Me.ID), "", "")
-                            Return .ToServerReplyContext
-                        End With
+                    replyContext = Await DebtorProxy.GetDebtorAsync(.ID, .IncludeContact, False)
+                    If replyContext.Success Then
+                        ' A successful reply with no model is turned into a not-found failure.
+                        If replyContext.Model Is Nothing Then
+                            With replyContext
+                                .ResultInformation = ""
+                                .Success = False
+                                .ErrorContext = New ErrorContext(String.Format("Debtor with ID {0} not found", Me.ID), "", "")
+                                Return .ToServerReplyContext
+                            End With
+                        End If
+                        .ItemModel = replyContext.Model
+                        .LoadLinkedTables()
+
+                        ' We should do an AfterGetItem
+                        .AfterGetItem()
+
+                        ' An empty name notifies all properties. Modified is then cleared so a freshly
+                        ' loaded record does not count as edited.
+                        .RaisePropertyChanged("")
+                        .Modified = False
                     End If
-                    .ItemModel = replyContext.Model
-                    .LoadLinkedTables()
 
-                    ' We should do an AfterGetItem
-                    .AfterGetItem()
-
-                    ' An empty name notifies all properties. Modified is then cleared so a freshly
-                    ' loaded record does not count as edited.
-                    .RaisePropertyChanged("")
-                    .Modified = False
-                End If
-
-                Return replyContext.ToServerReplyContext
+                    Return replyContext.ToServerReplyContext
+                End Using
 
             End If
 
@@ -128,50 +129,51 @@ Partial Public Class DebtorViewModel
 
                 If src.Success Then
 
-                    Dim DebtorProxy As New DebtorProxy
+                    Using DebtorProxy As New DebtorProxy
 
-                    ' Add, modify or delete the businessmodel depending on its state.
-                    If .ItemModel.IsAddedOrModifiedOrDeleted Then
-                        ' Counts the server update as one progress stage.
-                        .UpdateStages += 1
-                        src = Await DebtorProxy.UpdateDebtorAsync(.ItemModel, False)
+                        ' Add, modify or delete the businessmodel depending on its state.
+                        If .ItemModel.IsAddedOrModifiedOrDeleted Then
+                            ' Counts the server update as one progress stage.
+                            .UpdateStages += 1
+                            src = Await DebtorProxy.UpdateDebtorAsync(.ItemModel, False)
 
-                        .UpdateProgress += 1
-
-                        If src.Success Then
-
-                            Dim vmc As LKDebtorViewModelCollection = Nothing
-                            ' A summary list is only refreshed when the open list holds debtors.
-                            ' Otherwise vmc stays Nothing and only the sync store is updated.
-                            If TypeOf (EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection) Is LKDebtorViewModelCollection Then
-                                vmc = CType(EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection, LKDebtorViewModelCollection)
-                            End If
-
-                            ' AfterUpdate
-                            src = Await .AfterUpdateUserCode
+                            .UpdateProgress += 1
 
                             If src.Success Then
 
-                                .Modified = False
-
-                                ' UpdateLKData decides what to do from WasAdded,
-                                ' WasAddedOrModified and WasDeleted, so it runs before
-                                ' AcceptAllChanges.
-                                Await .UpdateLKData(DebtorProxy, vmc)
-
-                                If Not vmc Is Nothing Then
-                                    vmc.RefreshLookupList()
+                                Dim vmc As LKDebtorViewModelCollection = Nothing
+                                ' A summary list is only refreshed when the open list holds debtors.
+                                ' Otherwise vmc stays Nothing and only the sync store is updated.
+                                If TypeOf (EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection) Is LKDebtorViewModelCollection Then
+                                    vmc = CType(EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection, LKDebtorViewModelCollection)
                                 End If
 
-                                ' Raise the change event incase any of the the notifications have been lost
-                                .RaisePropertyChanged("LKViewModel")
+                                ' AfterUpdate
+                                src = Await .AfterUpdateUserCode
 
-                                ' Accept all pending changes
-                                .ItemModel.AcceptAllChanges()
+                                If src.Success Then
 
+                                    .Modified = False
+
+                                    ' UpdateLKData decides what to do from WasAdded,
+                                    ' WasAddedOrModified and WasDeleted, so it runs before
+                                    ' AcceptAllChanges.
+                                    Await .UpdateLKData(DebtorProxy, vmc)
+
+                                    If Not vmc Is Nothing Then
+                                        vmc.RefreshLookupList()
+                                    End If
+
+                                    ' Raise the change event incase any of the the notifications have been lost
+                                    .RaisePropertyChanged("LKViewModel")
+
+                                    ' Accept all pending changes
+                                    .ItemModel.AcceptAllChanges()
+
+                                End If
                             End If
                         End If
-                    End If
+                    End Using
                 End If
                 ' This runs whenever StartScreenUpdate ran, including after a failed step, so the
                 ' update screen is always closed.
@@ -238,8 +240,10 @@ Partial Public Class DebtorViewModel
                 Dim dm As LKDebtorModel
                 If Not LKDebtorViewModelCollection Is Nothing Then
                     lkvm = LKDebtorViewModelCollection.vmLK.Where(Function(x) x.ID = .Debtor).FirstOrDefault
-                    dm = lkvm.LKDebtorModel
-                    LKDebtorViewModelCollection.vmLK.Remove(lkvm)
+                    If Not lkvm Is Nothing Then
+                        dm = lkvm.LKDebtorModel
+                        LKDebtorViewModelCollection.vmLK.Remove(lkvm)
+                    End If
                 End If
                 ' The sync deletion runs whether or not a summary list is open.
                 Await DebtorProxy.DeleteDebtorToSyncAsync(True, .Debtor, False)
