@@ -222,10 +222,11 @@ Inherits ListItemBaseViewModel
 			        ' change flag or event is raised.
 			        If value IsNot Nothing Then
 			            Dim originalValue = ItemModel.LastCardPaymentStatus
-			            ' This setter does not raise LastCardPaymentStatus_Formatted, so a bound
-			            ' display of the decoded text is not told about the change.
+			            ' This setter also raises LastCardPaymentStatus_Formatted, so a bound
+			            ' display of the decoded text is told about the change.
 			            If ChangePropertyValue(ItemModel.LastCardPaymentStatus, value, "LastCardPaymentStatus") Then
 			                RaisePropertyChanged("LastCardPaymentStatus")
+			                RaisePropertyChanged("LastCardPaymentStatus_Formatted")
 			            End If
 			            ItemModel.MarkAsModified()
 						If Attached Then ParentCollection.Modified = True
