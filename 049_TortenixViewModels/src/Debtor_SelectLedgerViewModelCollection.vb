@@ -108,7 +108,7 @@ Public Class Debtor_SelectLedgerViewModelCollection
 
             ' The schedule lines are reselected only after their parent schedule has been
             ' selected above, so they follow the new current schedule.
-            If InvoiceCardScheduleViewModel.CardScheduleLineViewModelCollection IsNot Nothing Then
+            If InvoiceCardScheduleViewModel IsNot Nothing AndAlso InvoiceCardScheduleViewModel.CardScheduleLineViewModelCollection IsNot Nothing Then
               InvoiceCardScheduleViewModel.CardScheduleLineViewModelCollection.SetSelected(-1, True)
             End If
           End If
