@@ -96,12 +96,12 @@ Public Class DebtorsManager
                 Return (Language.GetLanguageString("CashReceipts", "Cash Receipts"))
             Case 520
                 ' For 520 the sign picks the resource key: negative amounts use ReturnedReceipts
-                ' and others use BankReceipts, though both pass the same English text.
+                ' and others use BankReceipts, each with its own English text.
                 If isNegative Then
                     Return (Language.GetLanguageString("ReturnedReceipts", "Returned Payment"))
 
                 End If
-                Return (Language.GetLanguageString("BankReceipts", "Returned Payment"))
+                Return (Language.GetLanguageString("BankReceipts", "Bank Receipts"))
 
             Case 530
                 Return (Language.GetLanguageString("BankDebitTransfers", "Bank Debit Transfers"))
