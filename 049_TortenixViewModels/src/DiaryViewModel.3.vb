@@ -372,7 +372,7 @@ Partial Public Class DiaryViewModel
 			If Bootstrapper.isDesignMode Then
 				Return False
 			Else
-				Return Owner_ContactLK?.Individual
+				Return If(Owner_ContactLK?.Individual, False)
 			End If
 		End Get
 	End Property
