@@ -31,6 +31,7 @@ Partial Public Class DiaryViewModel
                 ' ID no longer matches the foreign key. A changed VenueRoom is picked up on the
                 ' next read, and an unchanged one costs no search.
                 If Me.m_VenueRoom_VenueRoomLK Is Nothing OrElse Me.m_VenueRoom_VenueRoomLK.ID <> Me.VenueRoom Then
+                    Me.m_VenueRoom_VenueRoomLK = Nothing
                     If Me.ParentCollection IsNot Nothing Then
 
                         '/ If we have a parent view model then don't look at or disturb our local shadow copy
@@ -227,6 +228,7 @@ Partial Public Class DiaryViewModel
                 ' The cached task result is replaced only when it is empty or its ID differs from
                 ' TaskResult.
                 If Me.m_TaskResult_TaskResultLK Is Nothing OrElse Me.m_TaskResult_TaskResultLK.ID <> Me.TaskResult Then
+                    Me.m_TaskResult_TaskResultLK = Nothing
                     If Me.ParentCollection IsNot Nothing Then
 
                         '/ If we have a parent view model then don't look at or disturb our local shadow copy
