@@ -199,6 +199,7 @@ Partial Public Class DiaryViewModel
             ' after the key changes. This keeps repeated bindings from scanning the list each
             ' time.
             If m_RegisterKey_RegisterKeyLK Is Nothing OrElse m_RegisterKey_RegisterKeyLK.ID <> RegisterKey Then
+                m_RegisterKey_RegisterKeyLK = Nothing
                 ' Items in a collection share the collection's lookup list; a standalone item uses
                 ' its own RegisterKeyLK.
                 If ParentCollection IsNot Nothing Then
@@ -596,10 +597,10 @@ Partial Public Class DiaryViewModel
             End If
         End Get
         Set(value As Date)
-            ' Duration is rebuilt from only the hours and minutes of the span. Days and seconds
-            ' are dropped: an end 2h30m after the start gives 150, but an end 25h later gives 60.
+            ' Duration is rebuilt from the days, hours and minutes of the span. Seconds are
+            ' dropped: an end 2h30m after the start gives 150, and an end 25h later gives 1500.
             Dim tsSpan As TimeSpan = value - StartDateTime
-            Duration = tsSpan.Hours * 60 + tsSpan.Minutes
+            Duration = tsSpan.Days * 1440 + tsSpan.Hours * 60 + tsSpan.Minutes
             RaisePropertyChanged(NameOf(StartDateTime))
         End Set
     End Property
