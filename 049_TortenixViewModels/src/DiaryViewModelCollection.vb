@@ -358,12 +358,11 @@ Public Class DiaryViewModelCollection
     Dim SyncModelList As New List(Of syncDiaryModel)
     Dim DeletedList As New List(Of Guid)
 
-    ' Each pending item goes to at most one list. An item whose LKDiaryViewModel has
-    ' ModifyProperties set goes into SyncModelList even when it is deleted; only the remaining
-    ' deleted items go into DeletedList.
+    ' Each pending item goes to at most one list. Deleted items go into DeletedList; any other
+    ' item whose LKDiaryViewModel has ModifyProperties set goes into SyncModelList.
     For Each ViewModelItem In vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
 
-      If ViewModelItem.LKDiaryViewModel IsNot Nothing AndAlso ViewModelItem.LKDiaryViewModel.ModifyProperties Then
+      If ViewModelItem.LKDiaryViewModel IsNot Nothing AndAlso ViewModelItem.LKDiaryViewModel.ModifyProperties AndAlso Not ViewModelItem.ItemModelBase.IsDeleted Then
 
         Dim SyncModelItem As New syncDiaryModel
 
