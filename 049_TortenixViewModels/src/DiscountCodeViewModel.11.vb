@@ -65,9 +65,11 @@ Partial Public Class DiscountCodeViewModel
             ' On delete, the list entry is removed before the sync delete is sent.
             If Not LKDiscountCodeViewModelCollection Is Nothing Then
                 vmlk = LKDiscountCodeViewModelCollection.vmLK.Where(Function(x) x.ID = DiscountCodeID).FirstOrDefault
-                Dim mlkr As LKDiscountCodeModel
-                mlkr = vmlk.LKDiscountCodeModel
-                LKDiscountCodeViewModelCollection.vmLK.Remove(vmlk)
+                If Not vmlk Is Nothing Then
+                    Dim mlkr As LKDiscountCodeModel
+                    mlkr = vmlk.LKDiscountCodeModel
+                    LKDiscountCodeViewModelCollection.vmLK.Remove(vmlk)
+                End If
             End If
             Await DiscountCodeProxy.DeleteDiscountCodeToSyncAsync(True, DiscountCodeID, False)
         End If
