@@ -649,6 +649,7 @@ Partial Public Class DiscountCodeViewModel : Inherits RecordCardBaseViewModel(Of
           ' The cached entry is reused while its ID still matches ServiceType; the list is scanned
           ' again only when the cache is empty or ServiceType has moved to another ID.
           If m_ServiceType_ServiceTypeLK Is Nothing OrElse m_ServiceType_ServiceTypeLK.ID <> ServiceType Then
+            m_ServiceType_ServiceTypeLK = Nothing
             For Each LKVM As LKServiceTypeViewModel In ServiceTypeLK
               If LKVM.ID = ServiceType Then
                 m_ServiceType_ServiceTypeLK = LKVM
