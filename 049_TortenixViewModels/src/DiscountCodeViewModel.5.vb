@@ -155,6 +155,7 @@ Partial Public Class DiscountCodeViewModel
                 Else
                     If m_ActivitySection_ActivitySectionLK Is Nothing OrElse
                             m_ActivitySection_ActivitySectionLK.ID <> ActivitySection Then
+                        m_ActivitySection_ActivitySectionLK = Nothing
                         For Each refrec In ActivitySectionLK
                             If refrec.ID = ActivitySection Then
                                 m_ActivitySection_ActivitySectionLK = refrec
@@ -357,6 +358,7 @@ Partial Public Class DiscountCodeViewModel
                 Else
                     If m_ActivityLevel_ActivityLevelLK Is Nothing OrElse
                             m_ActivityLevel_ActivityLevelLK.ID <> ActivityLevel Then
+                        m_ActivityLevel_ActivityLevelLK = Nothing
                         For Each refrec In ActivityLevelLK
                             If refrec.ID = ActivityLevel Then
                                 m_ActivityLevel_ActivityLevelLK = refrec
@@ -480,6 +482,7 @@ Partial Public Class DiscountCodeViewModel
                 Else
                     If m_Audition_AuditionLK Is Nothing OrElse
                             m_Audition_AuditionLK.ID <> Audition Then
+                        m_Audition_AuditionLK = Nothing
                         For Each refrec In AuditionLK
                             If refrec.ID = Audition Then
                                 m_Audition_AuditionLK = refrec
