@@ -576,6 +576,7 @@ Partial Public Class DiscountCodeViewModel
             ' The cache is rebuilt only when it is empty or holds a different event than the
             ' current EventID.
             If m_EventID_EventLK Is Nothing OrElse m_EventID_EventLK.ID <> EventID Then
+                m_EventID_EventLK = Nothing
                 ' This is a linear scan where the first entry with a matching ID wins. Duplicate
                 ' IDs in EventLK after the first are ignored.
                 For Each itm As LKEventViewModel In EventLK
