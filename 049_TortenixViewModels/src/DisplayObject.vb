@@ -81,9 +81,11 @@ Public Class DisplayObject
       Return Me.m_HorizontalAlignment
     End Get
     Set(ByVal Value As HorizontalAlignmentEnum)
-      ' This setter assigns the field directly. It raises no PropertyChanged and does not call
-      ' SetModified.
-      Me.m_HorizontalAlignment = Value
+      ' This setter follows the same ChangePropertyValue pattern as the others.
+      If Me.ChangePropertyValue(Me.m_HorizontalAlignment, Value, "") = True Then
+        Me.RaisePropertyChanged("HorizontalAlignment")
+        Me.SetModified()
+      End If
     End Set
   End Property
   Private m_HorizontalAlignment As HorizontalAlignmentEnum
