@@ -3717,7 +3717,7 @@ Partial Public Class EventDelegateExtraViewModel
 	Public Overrides Async Function LoadLookups() As Task(Of Boolean)
 		Dim Reply As Models.ServerLKModelListReplyContext(Of LKVATCodeModel)
 		' LookupsLoaded is set before the await, so a second call made while the first is waiting
-		' does nothing, and a failed load is not retried.
+		' does nothing; a failed load clears it again so a later call tries once more.
 		If LookupsLoaded = False Then
 			Me.LookupsLoaded = True
 			Dim VATCodeProxy As New VATCodeProxy
@@ -3736,13 +3736,15 @@ Partial Public Class EventDelegateExtraViewModel
 				' On failure an empty list, not Nothing, is stored, so AvailableVATCodeLK returns
 				' an empty list and ticking the VAT box shows a message instead of throwing.
 				VATCodeLK = New List(Of LKVATCodeViewModel)
+				BaseViewModel.DisplayErrorMessage("Lookup VATCode", Reply.ErrorContext, Nothing)
+				Me.LookupsLoaded = False
 			End If
 			Me.RaisePropertyChanged("AvailableVATCodeLK")
 			Me.RaisePropertyChanged("VATCode_DisplayName")
-			Me.RaisePropertyChanged("VATCode_DisplayName")
+			Me.RaisePropertyChanged("VATCode_VATCodeLK")
 		End If
-		' True is returned whether or not the lookup call succeeded.
-		Return True
+		' False is returned when the lookup call failed.
+		Return Me.LookupsLoaded
 	End Function
 
 	Public Async Function EnsureEventExtra_EventExtraLKLoaded() As Task
