@@ -698,6 +698,7 @@ Partial Public Class EventDelegateViewModel
             ' The cached item is reused only while its ID still equals Bursary1. Any change to
             ' Bursary1 forces a fresh search on the next read.
             If If(m_Bursary1_BursaryLK Is Nothing, True, m_Bursary1_BursaryLK.[ID] <> Bursary1) Then
+                m_Bursary1_BursaryLK = Nothing
 
                 ' This is true exactly when ParentCollection is set. It must pick the same list
                 ' that was null-checked above.
