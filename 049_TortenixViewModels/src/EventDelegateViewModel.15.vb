@@ -46,6 +46,7 @@ Partial Public Class EventDelegateViewModel
                     ' The lists are scanned only when the cache is empty or holds a different ID.
                     ' Repeated reads with an unchanged key cost nothing.
                     If m_Bursary2_BursaryLK Is Nothing OrElse m_Bursary2_BursaryLK.ID <> Bursary2 Then
+                        m_Bursary2_BursaryLK = Nothing
 
                         ' Check if Parent Collection is Attached
                         If ParentCollection IsNot Nothing Then
