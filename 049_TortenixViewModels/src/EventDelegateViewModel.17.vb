@@ -33,6 +33,7 @@ Partial Public Class EventDelegateViewModel
         End If
 
         If searchLK Then
+          m_InterestSource_InterestSourceLK = Nothing
           ' A collection-owned item searches the collection's shared lookup list. A detached
           ' item searches its own list.
           If Not ParentCollection Is Nothing Then
@@ -203,6 +204,7 @@ Partial Public Class EventDelegateViewModel
         End If
 
         If searchLK Then
+          m_AdditionalInformationForm_TortenixFormLK = Nothing
           If Not ParentCollection Is Nothing Then
             For Each lk In ParentCollection.TortenixFormLK
               If lk.ID = AdditionalInformationForm Then
