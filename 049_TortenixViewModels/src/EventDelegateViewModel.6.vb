@@ -675,6 +675,7 @@ Partial Public Class EventDelegateViewModel
                 ' The cached lookup is reused while its ID still matches EventID. Otherwise the
                 ' list is scanned in order and the first entry with that ID is cached.
                 If m_EventID_EventLK Is Nothing OrElse m_EventID_EventLK.ID <> EventID Then
+                    m_EventID_EventLK = Nothing
                     If ParentCollection IsNot Nothing Then
                         For Each lookup As LKEventViewModel In ParentCollection.EventLK
                             If lookup.ID = EventID Then
