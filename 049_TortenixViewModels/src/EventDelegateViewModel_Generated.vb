@@ -629,6 +629,7 @@ Partial Public Class EventDelegateViewModel
             ' The cached row is reused while its ID still equals the key, so repeated binding
             ' reads skip the linear search. A changed key triggers a fresh search.
             If m_LeaveReason_LeaveReasonLK Is Nothing OrElse m_LeaveReason_LeaveReasonLK.ID <> key Then
+              m_LeaveReason_LeaveReasonLK = Nothing
               If ParentCollection IsNot Nothing Then
                 ' The first matching ID wins; any later duplicate in the list is never reached.
                 For Each item In ParentCollection.LeaveReasonLK
@@ -798,6 +799,7 @@ Partial Public Class EventDelegateViewModel
             ' The cached row is reused while its ID matches the key; otherwise the list is
             ' searched and the first match kept.
             If m_DiscountCodeID_DiscountCodeLK Is Nothing OrElse m_DiscountCodeID_DiscountCodeLK.ID <> key Then
+              m_DiscountCodeID_DiscountCodeLK = Nothing
               If ParentCollection IsNot Nothing Then
                 For Each item In ParentCollection.DiscountCodeLK
                   If item.ID = key Then
