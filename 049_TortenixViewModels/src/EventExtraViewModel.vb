@@ -3436,6 +3436,7 @@ Partial Public Class EventExtraViewModel
           End If
           Return True
       Catch ex As Exception
+          LookupsLoaded = False
           Throw
       End Try
   End Function
