@@ -235,7 +235,7 @@ Public Class EventExtraViewModelCollection
     End Function
 
     ''' <summary>
-    ''' Sends pending changes in stages: sync records for items whose lookup entry allows
+    ''' Sends pending changes in stages: sync records for kept items whose lookup entry allows
     ''' property changes, then the ids of deleted items, then the full changed models. Each of
     ''' the first two stages returns at once if it fails, so later stages run only after earlier
     ''' ones succeed.
@@ -246,7 +246,7 @@ Public Class EventExtraViewModelCollection
         Dim ModelList As New List(Of syncEventExtraModel)
         Dim ListGuid_Deleted As New List(Of Guid)
         For Each Item In vmList.Where(Function(x) Not x.ItemModelBase Is Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
-            If (Not Item.LKEventExtraViewModel Is Nothing) AndAlso (Item.LKEventExtraViewModel.ModifyProperties = True) Then
+            If (Not Item.ItemModelBase.IsDeleted) AndAlso (Not Item.LKEventExtraViewModel Is Nothing) AndAlso (Item.LKEventExtraViewModel.ModifyProperties = True) Then
                 Dim SyncModel As New syncEventExtraModel
                 With SyncModel
                     .EventExtra = Item.EventExtra
