@@ -246,7 +246,7 @@ Public Class EventExtra_SelectAvailabilityViewModel : Inherits Core.ViewModels.L
                     Select Case Me.ViewMode
                         Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Update
                             'Show if data present
-                            If Me.ExtraCount = 0 Then
+                            If Me.ExtraCount.GetValueOrDefault() = 0 Then
                                 Return False
                             Else
                                 Return True
