@@ -313,7 +313,7 @@ Partial Public Class EventPaymentViewModel
     Get
       If Bootstrapper.isDesignMode Then Return CType("01-Jan-2000", Date)
       ' StartDate is not nullable, so a missing lookup gives Date.MinValue here, never Nothing.
-      Return EventDelegate_EventDelegateLK?.StartDate
+      Return If(EventDelegate_EventDelegateLK?.StartDate, Date.MinValue)
     End Get
   End Property
 
@@ -591,7 +591,7 @@ Partial Public Class EventPaymentViewModel
       If Bootstrapper.isDesignMode Then Return CType("01-Jan-2000", Date)
       ' ApplicationDateTime is not nullable, so an unloaded lookup yields Date.MinValue, which
       ' the visibility check treats as empty.
-      Return EventDelegate_EventDelegateLK?.ApplicationDateTime
+      Return If(EventDelegate_EventDelegateLK?.ApplicationDateTime, Date.MinValue)
     End Get
   End Property
 
