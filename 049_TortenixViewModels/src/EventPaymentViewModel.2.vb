@@ -653,7 +653,6 @@ Partial Public Class EventPaymentViewModel
             If value = False Then
                 PaymentTransaction = Nothing
             Else
-                PaymentTransaction = Nothing
             End If
             RaisePropertyChanged("PaymentTransaction_IsChecked")
             RaisePropertyChanged("PaymentTransaction_Visible")
