@@ -377,6 +377,7 @@ Partial Public Class EventViewModel
             ' changed elsewhere, the next read picks that up without anyone clearing the
             ' cache.
             If m_ApprovedBy_UserLK Is Nothing OrElse m_ApprovedBy_UserLK.ID <> ApprovedBy Then
+                m_ApprovedBy_UserLK = Nothing
 
                 ' This is a linear scan of the lookup list, and Exit For keeps the first entry
                 ' whose ID matches.
@@ -1023,6 +1024,7 @@ Partial Public Class EventViewModel
 
             ' Update the Model if reference does not.
             If m_VATCode_VATCodeLK Is Nothing OrElse m_VATCode_VATCodeLK.ID <> VATCode Then
+                m_VATCode_VATCodeLK = Nothing
 
                 ' This is a linear scan of the lookup list, and the first entry whose ID
                 ' equals VATCode is cached.
