@@ -161,6 +161,7 @@ Partial Public Class EventViewModel
         ' ID has changed, TeacherLK is scanned in order and the first record with that ID becomes
         ' the new cache.
         If (m_PrimaryTeacherID_TeacherLK Is Nothing OrElse m_PrimaryTeacherID_TeacherLK.ID <> Me.PrimaryTeacherID) Then
+          m_PrimaryTeacherID_TeacherLK = Nothing
           For Each record As Tortenix.ViewModels.LKTeacherViewModel In Me.TeacherLK
             If (record.ID = Me.PrimaryTeacherID) Then
               m_PrimaryTeacherID_TeacherLK = record
