@@ -865,6 +865,7 @@ Partial Public Class EventViewModel
                 RaisePropertyChanged(NameOf(ActivityCancelReason_Visible))
             Case NameOf(EvidenceRequired)
                 RaisePropertyChanged(NameOf(EvidenceDsc_Visible))
+                RaisePropertyChanged("TabVisible")
             Case NameOf(ActivitySection_IsChecked)
                 ' Raised by name so the view re-evaluates GetTabVisible. This makes the
                 ' Catalogue tab appear or hide when the activity section is ticked.
