@@ -104,8 +104,10 @@ Partial Public Class EventViewModel
             If LKEventViewModelCollection IsNot Nothing Then
                 ' Only the first entry with this EventID is removed.
                 RemovedVMZone = LKEventViewModelCollection.vmLK.Where(Function(x) x.ID = Me.EventID).FirstOrDefault
-                dbLK = RemovedVMZone.LKEventModel
-                LKEventViewModelCollection.vmLK.Remove(RemovedVMZone)
+                If RemovedVMZone IsNot Nothing Then
+                    dbLK = RemovedVMZone.LKEventModel
+                    LKEventViewModelCollection.vmLK.Remove(RemovedVMZone)
+                End If
             End If
 
             ' Now notify server
