@@ -45,9 +45,9 @@ Partial Public Class EventViewModel
     Public Overrides Async Function AfterUpdateUserCode() As Task(Of ServerReplyContext)
 
         Dim mServerReply As ServerReplyContext = Await MyBase.AfterUpdateUserCode()
-        ' When a delegate collection exists, its save result replaces the base reply, so the
-        ' steps below depend on the delegate save alone.
-        If Me.EventDelegateViewModelCollection IsNot Nothing Then mServerReply = Await Me.EventDelegateViewModelCollection.UpdateDelegatesAsync()
+        ' When the base save succeeded and a delegate collection exists, its save result
+        ' replaces the base reply, so the steps below depend on both saves.
+        If mServerReply.Success AndAlso Me.EventDelegateViewModelCollection IsNot Nothing Then mServerReply = Await Me.EventDelegateViewModelCollection.UpdateDelegatesAsync()
         ' Each step runs only if the previous one succeeded, so the picture and appointment
         ' date are touched only after the record and its delegates are saved.
         If mServerReply.Success Then mServerReply = Await UpdateMediaData() 'update media data after updating
