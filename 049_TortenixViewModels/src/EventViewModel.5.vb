@@ -342,8 +342,9 @@ Partial Public Class EventViewModel
             ' equals CentreID, so repeated reads by the many CentreID_* properties cost a
             ' single comparison. The scan uses the full list, not AvailableCentreLK, so an
             ' archived centre already stored on the event still resolves. If the scan finds no
-            ' match, the previously cached value is returned unchanged.
+            ' match, Nothing is returned.
             If m_CentreID_CentreLK Is Nothing OrElse m_CentreID_CentreLK.ID <> CentreID Then
+                m_CentreID_CentreLK = Nothing
                 For Each vm As LKCentreViewModel In CentreLK
                     If vm.ID = CentreID Then
                         m_CentreID_CentreLK = vm
