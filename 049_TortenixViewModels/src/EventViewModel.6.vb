@@ -41,6 +41,7 @@ Partial Public Class EventViewModel
                     ' longer equals ActivitySection. Repeated reads of the section fields below
                     ' then cost one comparison each instead of a scan.
                     If m_ActivitySection_ActivitySectionLK Is Nothing OrElse m_ActivitySection_ActivitySectionLK.ID <> ActivitySection Then
+                        m_ActivitySection_ActivitySectionLK = Nothing
                         For Each _ActivitySectionLK As LKActivitySectionViewModel In ActivitySectionLK
                             Dim lActivitySectionLK = DirectCast(_ActivitySectionLK, LKActivitySectionViewModel)
                             ' The first item with a matching ID wins; any later item with the same
