@@ -196,7 +196,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.isDesignMode Then
                 Return 0
             Else
-                Return ServiceType_ServiceTypeLK?.BookingType
+                Return If(ServiceType_ServiceTypeLK?.BookingType, 0)
             End If
         End Get
     End Property
@@ -277,7 +277,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return ServiceType_ServiceTypeLK?.RequestMedicalNotes
+                Return If(ServiceType_ServiceTypeLK?.RequestMedicalNotes, False)
             End If
         End Get
     End Property
@@ -317,7 +317,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return ServiceType_ServiceTypeLK?.RequestSpecialAccess
+                Return If(ServiceType_ServiceTypeLK?.RequestSpecialAccess, False)
             End If
         End Get
     End Property
@@ -357,7 +357,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return ServiceType_ServiceTypeLK?.RequestPupilConsents
+                Return If(ServiceType_ServiceTypeLK?.RequestPupilConsents, False)
             End If
         End Get
     End Property
@@ -397,7 +397,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return ServiceType_ServiceTypeLK?.RequestShareInfo
+                Return If(ServiceType_ServiceTypeLK?.RequestShareInfo, False)
             End If
         End Get
     End Property
@@ -437,7 +437,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return ServiceType_ServiceTypeLK?.RequestEthnicity
+                Return If(ServiceType_ServiceTypeLK?.RequestEthnicity, False)
             End If
         End Get
     End Property
@@ -477,7 +477,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return ServiceType_ServiceTypeLK?.RequestFSM
+                Return If(ServiceType_ServiceTypeLK?.RequestFSM, False)
             End If
         End Get
     End Property
@@ -517,7 +517,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return ServiceType_ServiceTypeLK?.RequestLAC
+                Return If(ServiceType_ServiceTypeLK?.RequestLAC, False)
             End If
         End Get
     End Property
@@ -557,7 +557,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return ServiceType_ServiceTypeLK?.RequestSEN
+                Return If(ServiceType_ServiceTypeLK?.RequestSEN, False)
             End If
         End Get
     End Property
@@ -597,7 +597,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return ServiceType_ServiceTypeLK?.RequestPupilSchool
+                Return If(ServiceType_ServiceTypeLK?.RequestPupilSchool, False)
             End If
         End Get
     End Property
@@ -637,7 +637,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return ServiceType_ServiceTypeLK?.RequestHasBeenInCare
+                Return If(ServiceType_ServiceTypeLK?.RequestHasBeenInCare, False)
             End If
         End Get
     End Property
@@ -677,7 +677,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return ServiceType_ServiceTypeLK?.RequestIsCarer
+                Return If(ServiceType_ServiceTypeLK?.RequestIsCarer, False)
             End If
         End Get
     End Property
@@ -717,7 +717,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return ServiceType_ServiceTypeLK?.RequestInterest
+                Return If(ServiceType_ServiceTypeLK?.RequestInterest, False)
             End If
         End Get
     End Property
@@ -757,7 +757,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return ServiceType_ServiceTypeLK?.RequestNationality
+                Return If(ServiceType_ServiceTypeLK?.RequestNationality, False)
             End If
         End Get
     End Property
@@ -983,7 +983,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return ServiceType_ServiceTypeLK?.Archive
+                Return If(ServiceType_ServiceTypeLK?.Archive, False)
             End If
         End Get
     End Property
