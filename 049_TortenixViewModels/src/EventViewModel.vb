@@ -326,7 +326,6 @@ Partial Public Class EventViewModel
          If Not value Then
             VenueRoom = Nothing
          Else
-            VenueRoom = Nothing
          End If
          ' The Visible flag is raised as well, because View-mode visibility depends on whether a
          ' room is set.
