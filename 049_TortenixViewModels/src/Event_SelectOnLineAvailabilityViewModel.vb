@@ -896,7 +896,6 @@ Partial Public Class Event_SelectOnLineAvailabilityViewModel
       If value = False Then
         ActivityLevel = Nothing
       Else
-        ActivityLevel = Nothing
       End If
 
       RaisePropertyChanged("ActivityLevel_IsChecked")
@@ -998,7 +997,6 @@ Partial Public Class Event_SelectOnLineAvailabilityViewModel
       If value = False Then
         ActivitySection = Nothing
       Else
-        ActivitySection = Nothing
       End If
 
       RaisePropertyChanged("ActivitySection_IsChecked")
