@@ -304,6 +304,7 @@ Partial Public Class ExamSessionApplicantViewModel
 					' lookup on the next read. The comparison is safe here because DiscountCodeID
 					' has a value.
 					If m_DiscountCodeID_DiscountCodeLK Is Nothing OrElse m_DiscountCodeID_DiscountCodeLK.ID <> Me.DiscountCodeID Then
+						m_DiscountCodeID_DiscountCodeLK = Nothing
 						If ParentCollection IsNot Nothing Then
 							' The parent collection's list is used instead of this record's own
 							' DiscountCodeLK whenever a parent exists. With duplicate IDs the
