@@ -33,6 +33,7 @@ Partial Public Class ExamSessionApplicantViewModel
           ' so duplicate IDs resolve to the earliest entry.
           If .m_InterestSource_InterestSourceLK Is Nothing OrElse
              .m_InterestSource_InterestSourceLK.ID <> .InterestSource Then
+            .m_InterestSource_InterestSourceLK = Nothing
             If .ParentCollection IsNot Nothing Then
               For Each pLK As LKInterestSourceViewModel In .ParentCollection.InterestSourceLK
                 If pLK.ID = .InterestSource Then
