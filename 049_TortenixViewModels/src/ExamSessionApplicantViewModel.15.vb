@@ -82,6 +82,7 @@ Partial Public Class ExamSessionApplicantViewModel
             ' The cached lookup is reused only while its ID still equals ExamBoardGrade. Otherwise
             ' the list is searched again, so a changed grade ID is picked up on the next read.
             If (m_ExamBoardGrade_ExamBoardGradeLK Is Nothing OrElse m_ExamBoardGrade_ExamBoardGradeLK.ID <> ExamBoardGrade) Then
+                m_ExamBoardGrade_ExamBoardGradeLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     ' The collection's shared list is searched first. The entry's own list is used
                     ' only when the entry has no parent collection.
@@ -276,6 +277,7 @@ Partial Public Class ExamSessionApplicantViewModel
             ' The cached subject is kept only while its ID matches Subject. Otherwise the list is
             ' searched again.
             If (m_Subject_SubjectLK Is Nothing OrElse m_Subject_SubjectLK.ID <> Subject) Then
+                m_Subject_SubjectLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each lk In ParentCollection.SubjectLK
                         If lk.ID = Subject Then
@@ -645,7 +647,7 @@ Partial Public Class ExamSessionApplicantViewModel
       ' That keeps ActivityStatusDsc, which reads the lookup's formatted status, in step. Both
       ' names are raised because both depend on Status.
       If ChangePropertyValue(Status, value, "") Then
-        LKExamSessionApplicantViewModel.LKExamSessionApplicantModel.Status = value
+        If LKExamSessionApplicantViewModel IsNot Nothing Then LKExamSessionApplicantViewModel.LKExamSessionApplicantModel.Status = value
         RaisePropertyChanged("ActivityStatus")
         RaisePropertyChanged("ActivityStatusDsc")
       End If
