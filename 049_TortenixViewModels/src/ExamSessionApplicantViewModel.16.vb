@@ -45,7 +45,8 @@ Partial Public Class ExamSessionApplicantViewModel
       End With
 
     Catch ex As Exception
-      Throw
+      Me.ItemModel.AdditionalInformationXML_Reading = False
+      BaseViewModel.DisplayErrorMessage("Get ExamSessionApplicant AdditionalInformationXML", New ErrorContext(ex.Message, "", ""), Nothing)
     End Try
 
   End Sub
