@@ -20,7 +20,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public Async Function EnsureInvoiceTransID_DLInvoiceLKLoaded() As Task
         ' The cached lookup is replaced whenever InvoiceTransID no longer matches its ID. If the
         ' fetch fails, the previous lookup stays cached.
-        If m_InvoiceTransID_DLInvoiceLK Is Nothing OrElse m_InvoiceTransID_DLInvoiceLK.ID <> InvoiceTransID Then
+        If InvoiceTransID.HasValue AndAlso (m_InvoiceTransID_DLInvoiceLK Is Nothing OrElse m_InvoiceTransID_DLInvoiceLK.ID <> InvoiceTransID) Then
             Dim proxy As New DLInvoiceProxy()
             Dim svrContext = Await proxy.DLInvoiceLookupItemAsync(InvoiceTransID.Value, False)
 
@@ -57,30 +57,46 @@ Partial Public Class ExamSessionApplicantViewModel
             If Me.ChangePropertyValue(Me.m_ExamDetails_IsExpanded, value) Then
                 Me.RaisePropertyChanged("ExamDetails_IsExpanded")
 
-                ' The load runs on a separate task that is not awaited, so the setter returns
+                ' The load is started without being awaited, so the setter returns
                 ' before the item arrives.
-                System.Threading.Tasks.Task.Run(Async Function() As System.Threading.Tasks.Task
-                                                    Dim svrContext = Await LoadExamSessionApplicantAsync()
-                                                End Function)
+                Me.LoadExamSessionApplicantOnExpand()
             End If
         End Set
     End Property
 
+    Private Async Sub LoadExamSessionApplicantOnExpand()
+        Await LoadExamSessionApplicantAsync()
+    End Sub
+
+    Private m_ExamSessionApplicantLoad As System.Threading.Tasks.TaskCompletionSource(Of ServerReplyContext)
+
     Public Async Function LoadExamSessionApplicantAsync() As [Task](Of ServerReplyContext)
         Dim svrContext As ServerReplyContext
 
-        ' The item is fetched only while ItemModel is Nothing. Later calls from expanding the
-        ' panel or selecting tab 2 skip the fetch and return a new default ServerReplyContext.
+        ' The item is fetched only while ItemModel is Nothing. A call made while that fetch runs
+        ' waits for it and returns its reply. Later calls from expanding the panel or selecting
+        ' tab 2 skip the fetch and return a new default ServerReplyContext.
+        If m_ExamSessionApplicantLoad IsNot Nothing Then Return Await m_ExamSessionApplicantLoad.Task
         If (ItemModel Is Nothing) Then
-            svrContext = Await GetItem(0)
-            ' On failure the jump skips the lookup load and the formatted XML notification, and
-            ' the failed context is returned.
-            If Not svrContext.Success Then Me.DisplayErrorMessage("Load Exam Session Applicant", svrContext.ErrorContext) : GoTo EndOf
+            Dim load As New System.Threading.Tasks.TaskCompletionSource(Of ServerReplyContext)()
+            m_ExamSessionApplicantLoad = load
+            Try
+                svrContext = Await GetItem(0)
+                ' On failure the jump skips the lookup load and the formatted XML notification, and
+                ' the failed context is returned.
+                If Not svrContext.Success Then Me.DisplayErrorMessage("Load Exam Session Applicant", svrContext.ErrorContext) : GoTo EndOf
 
-            Await Me.ParentCollection.LoadLookups()
-            Me.RaisePropertyChanged("AdditionalInformationXML_Formatted")
+                Await Me.ParentCollection.LoadLookups()
+                Me.RaisePropertyChanged("AdditionalInformationXML_Formatted")
 EndOf:
-            Return svrContext
+                load.SetResult(svrContext)
+                Return svrContext
+            Catch ex As Exception
+                load.SetException(ex)
+                Throw
+            Finally
+                m_ExamSessionApplicantLoad = Nothing
+            End Try
         End If
 
         Return New ServerReplyContext()
