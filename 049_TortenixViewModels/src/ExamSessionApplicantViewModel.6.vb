@@ -377,8 +377,9 @@ Partial Public Class ExamSessionApplicantViewModel
 
       ' The cached entry is reused until its ID no longer equals ExamSession, so changing
       ' ExamSession makes the next read search again. If no entry in the list has that ID, the
-      ' field keeps whatever it held before.
+      ' field is cleared and Nothing is returned.
       If (m_ExamSession_ExamSessionLK Is Nothing) OrElse (m_ExamSession_ExamSessionLK.ID <> ExamSession) Then
+        m_ExamSession_ExamSessionLK = Nothing
         If ParentCollection IsNot Nothing Then
           ' ParentCollection.ExamSessionLK is known to be non-null here because the check above
           ' returned early otherwise.
