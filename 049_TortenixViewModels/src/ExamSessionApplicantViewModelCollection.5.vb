@@ -39,10 +39,9 @@ Partial Public Class ExamSessionApplicantViewModelCollection
             ' never sent or refreshed.
             For Each item As ExamSessionApplicantViewModel In (From x In vmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
                 ' Only items whose lookup view model allows property changes are copied into
-                ' the sync batch. Because this is an ElseIf chain, such an item goes into the
-                ' update batch even when it is marked deleted. Only the remaining deleted
+                ' the update sync batch, and only when they are not marked deleted. Deleted
                 ' items reach the delete batch.
-                If item.LKExamSessionApplicantViewModel IsNot Nothing AndAlso item.LKExamSessionApplicantViewModel.ModifyProperties Then
+                If Not item.ItemModelBase.IsDeleted AndAlso item.LKExamSessionApplicantViewModel IsNot Nothing AndAlso item.LKExamSessionApplicantViewModel.ModifyProperties Then
                     Dim syncItem As New PCM.syncExamSessionApplicantModel
                     With syncItem
                         .ExamSessionApplicant = item.ExamSessionApplicant
