@@ -177,7 +177,7 @@ Partial Public Class ExamSessionApplicantViewModel
         Get
             ' The design sample is non-zero, so the zero test in _Visible does not hide the cost.
             If Bootstrapper.isDesignMode Then Return 1
-            Return ExamSession_ExamSessionLK?.Cost
+            Return If(ExamSession_ExamSessionLK?.Cost, 0D)
         End Get
     End Property
 
