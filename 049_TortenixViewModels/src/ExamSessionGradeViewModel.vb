@@ -761,9 +761,10 @@ Public Class ExamSessionGradeViewModel
                 Return Nothing
             End If
             ' The cached row is reused while its ID still equals ExamSession. The list is scanned
-            ' linearly only when the cache is empty or the key has changed. With an empty cache
-            ' and no matching row, the result is Nothing.
+            ' linearly only when the cache is empty or the key has changed. With no matching row,
+            ' the cache is cleared and the result is Nothing.
             If m_ExamSession_ExamSessionLK Is Nothing OrElse m_ExamSession_ExamSessionLK.ID <> ExamSession Then
+                m_ExamSession_ExamSessionLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each m In ParentCollection.ExamSessionLK
                         If m.ID = ExamSession Then
@@ -2266,6 +2267,7 @@ Public Class ExamSessionGradeViewModel
                 Return Nothing
             End If
             If m_ExamBoardGrade_ExamBoardGradeLK Is Nothing OrElse m_ExamBoardGrade_ExamBoardGradeLK.ID <> ExamBoardGrade Then
+                m_ExamBoardGrade_ExamBoardGradeLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each m In ParentCollection.ExamBoardGradeLK
                         If m.ID = ExamBoardGrade Then
