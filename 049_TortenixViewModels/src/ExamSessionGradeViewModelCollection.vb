@@ -108,7 +108,8 @@ Public Class ExamSessionGradeViewModelCollection
 #Region "ViewModel Functions"
     Public Overrides Sub RefreshModifiedItem(ByVal ID As System.Guid)
         ' Only the first item with a matching ID is refreshed.
-        Me.vmList.Where(Function(List) List.ID = ID).FirstOrDefault.RaisePropertyChanged("")
+        Dim Item As ExamSessionGradeViewModel = Me.vmList.Where(Function(List) List.ID = ID).FirstOrDefault
+        If Not Item Is Nothing Then Item.RaisePropertyChanged("")
     End Sub
 
 #End Region
