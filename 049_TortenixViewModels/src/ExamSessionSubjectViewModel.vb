@@ -454,6 +454,7 @@ Public Class ExamSessionSubjectViewModel
       ' The entry is searched for again only when the cached one is empty or its ID no longer
       ' equals ExamSession. The scan is linear, and if IDs repeat the first match wins.
       If m_ExamSession_ExamSessionLK Is Nothing OrElse m_ExamSession_ExamSessionLK.ID <> Me.ExamSession Then
+        m_ExamSession_ExamSessionLK = Nothing
         If Me.ParentCollection IsNot Nothing Then
           For Each lk In Me.ParentCollection.ExamSessionLK
             If lk.ID = Me.ExamSession Then
@@ -1765,6 +1766,7 @@ Public Class ExamSessionSubjectViewModel
       ' Searched again only when the cached entry is empty or its ID no longer equals Subject.
       ' The first matching ID wins.
       If m_Subject_SubjectLK Is Nothing OrElse m_Subject_SubjectLK.ID <> Me.Subject Then
+        m_Subject_SubjectLK = Nothing
         If Me.ParentCollection IsNot Nothing Then
           For Each lk In Me.ParentCollection.SubjectLK
             If lk.ID = Me.Subject Then
