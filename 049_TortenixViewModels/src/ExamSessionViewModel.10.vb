@@ -87,8 +87,10 @@ Partial Public Class ExamSessionViewModel
                 ' The pick-list entry is removed before the sync delete is awaited, so the list
                 ' changes even if that delete fails.
                 lkm = LKExamSessionViewModelCollection.vmLK.Where(Function(x) x.ID = ItemModel.ExamSession).FirstOrDefault
-                Dim model = lkm.LKExamSessionModel
-                LKExamSessionViewModelCollection.vmLK.Remove(lkm)
+                If lkm IsNot Nothing Then
+                    Dim model = lkm.LKExamSessionModel
+                    LKExamSessionViewModelCollection.vmLK.Remove(lkm)
+                End If
             End If
             ' The sync delete is keyed by ExamSession and runs whether or not a pick list was
             ' passed.
