@@ -136,8 +136,9 @@ Partial Public Class ExamSessionViewModel
         Return Nothing
       Else
         ' Search again only when nothing is cached or the cached ID no longer equals ServiceType.
-        ' If no entry matches, the field keeps whatever it held before, which may be Nothing.
+        ' If no entry matches, the field is left as Nothing.
         If m_ServiceType_ServiceTypeLK Is Nothing OrElse m_ServiceType_ServiceTypeLK.ID <> ServiceType Then
+          m_ServiceType_ServiceTypeLK = Nothing
           For Each serviceTypeItem As LKServiceTypeViewModel In ServiceTypeLK
             If serviceTypeItem.ID = ServiceType Then
               m_ServiceType_ServiceTypeLK = serviceTypeItem
