@@ -846,6 +846,7 @@ Partial Public Class ExamSessionViewModel
              Me.m_ActivitySection_ActivitySectionLK.ID <> Me.ActivitySection Then
             ' This is a linear scan, and the first entry with a matching ID is taken, so any
             ' later entry with the same ID is never used.
+            Me.m_ActivitySection_ActivitySectionLK = Nothing
             For Each objLK In ActivitySectionLK
               If objLK.ID = Me.ActivitySection Then
                 Me.m_ActivitySection_ActivitySectionLK = objLK
@@ -854,7 +855,7 @@ Partial Public Class ExamSessionViewModel
             Next
           End If
 
-          ' If the scan finds no match and nothing was cached, this returns Nothing.
+          ' If the scan finds no match, this returns Nothing.
           Return Me.m_ActivitySection_ActivitySectionLK
         End If
 
@@ -1218,6 +1219,7 @@ Partial Public Class ExamSessionViewModel
           If Me.m_ActivityLevel_ActivityLevelLK Is Nothing OrElse
              Me.m_ActivityLevel_ActivityLevelLK.ID <> Me.ActivityLevel Then
             ' The first entry with a matching ID wins, and any later duplicates are never used.
+            Me.m_ActivityLevel_ActivityLevelLK = Nothing
             For Each objLK In ActivityLevelLK
               If objLK.ID = Me.ActivityLevel Then
                 Me.m_ActivityLevel_ActivityLevelLK = objLK
