@@ -616,7 +616,6 @@ Public Class ExamSession_SelectOnLineAvailabilityViewModel '--------------------
          If value = False Then
             ActivityLevel = Nothing
          Else
-            ActivityLevel = Nothing
          End If
          Call Me.RaisePropertyChanged(NameOf(ActivityLevel_IsChecked))
          Call Me.RaisePropertyChanged(NameOf(ActivityLevel_Visible))
@@ -707,7 +706,6 @@ Public Class ExamSession_SelectOnLineAvailabilityViewModel '--------------------
          If value = False Then
             ActivitySection = Nothing
          Else
-            ActivitySection = Nothing
          End If
          Call Me.RaisePropertyChanged(NameOf(ActivitySection_IsChecked))
          Call Me.RaisePropertyChanged(NameOf(ActivitySection_Visible))
