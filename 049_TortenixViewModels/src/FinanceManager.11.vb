@@ -28,7 +28,7 @@ Partial Public Class FinanceManager
                 PostTransactionViewModel.PostDebtor_SelectLedgerViewModel.TransType = TransTypeEnum.DebtorLedgerAdjustment
                 PostTransactionViewModel.PostDebtor_SelectLedgerViewModel.TransLineNo = CInt(CStr(PostTransactionViewModel.DLInvoiceViewModel.Debtor_SelectLedgerViewModelCollection.vmList.Where(Function(x) x.TransID = PostTransactionViewModel.Debtor_SelectLedgerViewModel.TransID).Max(Function(x) x.TransLineNo) + 1))
                 PostTransactionViewModel.PostDebtor_SelectLedgerViewModel.ItemModel.CreatedBy = EnsembleViewModel.CurrentUser.ContactModel.ContactID
-                PostTransactionViewModel.PostDebtor_SelectLedgerViewModel.ItemModel.CreatedByName = EnsembleViewModel.CurrentUser.ContactModel.FirstName & " " & EnsembleViewModel.CurrentUser.ContactModel.FirstName
+                PostTransactionViewModel.PostDebtor_SelectLedgerViewModel.ItemModel.CreatedByName = EnsembleViewModel.CurrentUser.ContactModel.FirstName & " " & EnsembleViewModel.CurrentUser.ContactModel.LastName
                 PostTransactionViewModel.PostDebtor_SelectLedgerViewModel.ItemModel.TransDate = PostTransactionViewModel.TransDate
 
                 Dim DLInvoiceLineViewModel = New DLInvoiceLineViewModel(Me.DLAdjustmentViewModelCollection, True, Nothing, Nothing)
