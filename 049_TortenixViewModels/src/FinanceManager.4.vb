@@ -137,17 +137,24 @@ Partial Public Class FinanceManager
                         ' lines gives 3.33 per line.
                         Dim NewAmountPerPeriod = Decimal.Round(RemainingValue / PeriodCtr, 2)
                         'once the difference has been reached, any other schedule lines will need to be deleted
-                        For Each CardScheduleLine In CardScheduleViewModel.CardScheduleLineViewModelCollection.vmList.Where(Function(x) x.Status <> "S").OrderBy(Function(x) x.ScheduleDate)
+                        For Each CardScheduleLine In CardScheduleViewModel.CardScheduleLineViewModelCollection.vmList.Where(Function(x) x.Status <> "S").OrderBy(Function(x) x.Amount).ThenBy(Function(x) x.ScheduleDate)
                             Await CardScheduleLine.EnsureItemLoaded()
                             CurrentPeriod += 1
-                            ' The last line takes whatever is left, so rounding residue lands
-                            ' there. Continuing the example, it gets 10 - 6.66 = 3.34. This mode
-                            ' has no under-5 folding.
+                            ' Lines are visited smallest first, so the last and largest line takes
+                            ' whatever is left and rounding residue lands there. Continuing the
+                            ' example, it gets 10 - 6.66 = 3.34. This mode has no under-5 folding.
                             If CurrentPeriod < PeriodCtr Then
                                 'if we are still calculating the difference
                                 Dim AdjNewCardScheduleLine = CardScheduleLine
-                                AdjNewCardScheduleLine.Amount -= NewAmountPerPeriod
-                                RemainingValue -= NewAmountPerPeriod
+                                If NewAmountPerPeriod > AdjNewCardScheduleLine.Amount Then
+                                    'the share exceeds this line, so delete it and spread the rest over the lines that follow
+                                    RemainingValue -= AdjNewCardScheduleLine.Amount
+                                    CardScheduleLine.ItemModel.MarkAllAsDeleted()
+                                    NewAmountPerPeriod = Decimal.Round(RemainingValue / (PeriodCtr - CurrentPeriod), 2)
+                                Else
+                                    AdjNewCardScheduleLine.Amount -= NewAmountPerPeriod
+                                    RemainingValue -= NewAmountPerPeriod
+                                End If
                             Else
                                 'if the difference has now been reached then reduce the mount of the schedule line by the difference
                                 Dim AdjNewCardScheduleLine = CardScheduleLine
