@@ -45,7 +45,7 @@ Partial Public Class FinanceManager
                 ' value with no VAT.
                 If PostTransactionViewModel.DLInvoiceViewModel.DLInvoiceLineViewModelCollection.vmFilteredList(0).VATRate > 0 Then
                     'work out the vat amount
-                    ExcTrxValue = Math.Round(Convert.ToSingle(IncTrxValue) / (100 + PostTransactionViewModel.DLInvoiceViewModel.DLInvoiceLineViewModelCollection.vmFilteredList(0).VATRate) * 100, 2)
+                    ExcTrxValue = Math.Round(IncTrxValue / (100 + Convert.ToDecimal(PostTransactionViewModel.DLInvoiceViewModel.DLInvoiceLineViewModelCollection.vmFilteredList(0).VATRate)) * 100, 2)
                     ' VAT is the remainder, so goods plus VAT always equals the balance and
                     ' rounding falls into VAT. Example: balance 120.00 at rate 20 gives 120 / 120
                     ' * 100 = 100.00 goods and 20.00 VAT.
@@ -97,7 +97,7 @@ Partial Public Class FinanceManager
                 Dim csResponse As ServerReplyContext = Await ChangePaymentScheduleAsync(PostTransactionViewModel.PupilActivityViewModel,
                                                                                         PostTransactionViewModel.DLInvoiceViewModel.CardScheduleViewModelCollection.CurrentListViewModel,
                                                                                         InvLineVM.TransValue,
-                                                                                        PostTransactionViewModel.DLInvoiceViewModel.TransValue + PostTransactionViewModel.DLInvoiceViewModel.PaidValue,
+                                                                                        PostTransactionViewModel.DLInvoiceViewModel.TransValue - PostTransactionViewModel.DLInvoiceViewModel.PaidValue,
                                                                                         CardScheduleAllocationEnum.AllocateFromEndOfList,
                                                                                         PostTransactionViewModel.PupilActivityViewModel.ActivityDebtor_Email,
                                                                                         PostTransactionViewModel.DebtorEmailName)
