@@ -37,7 +37,17 @@ Partial Public Class FinanceManager
                                                End Sub
 
         PostTransactionViewModel.SaveAction = Async Sub()
-                                                Await PostDLReceiptAsync(PostTransactionViewModel)
+                                                If Not PostTransactionViewModel.UpdateInProgress Then
+                                                  PostTransactionViewModel.UpdateInProgress = True
+                                                  Dim SaveReply = Await PostDLReceiptAsync(PostTransactionViewModel)
+                                                  If SaveReply.Success Then
+                                                    PostTransactionViewModel.ParentContainerViewModel.DisplayPanelCollectionViewModel.SelectedPanel = 0
+                                                    PostTransactionViewModel.ParentContainerViewModel.DisplayPanelCollectionViewModel.DisplayPanels.Remove(dialogPanel)
+                                                  Else
+                                                    Tortenix.Core.ViewModels.BaseViewModel.DisplayErrorMessage("Post Receipt", SaveReply.ErrorContext, Nothing)
+                                                  End If
+                                                  PostTransactionViewModel.UpdateInProgress = False
+                                                End If
                                               End Sub
 
         ' Define ToolBar...
@@ -111,6 +121,9 @@ Partial Public Class FinanceManager
                                                            PostTransactionViewModel.DLInvoiceViewModel.CardScheduleViewModelCollection.CurrentListViewModel,
                                                            -PostTransactionViewModel.TransValue, PostTransactionViewModel.OutstandingAmount, PostTransactionViewModel.CardScheduleAllocation,
                                                            PostTransactionViewModel.PupilActivityViewModel.ActivityDebtor_Email, PostTransactionViewModel.DebtorEmailName)
+              If Not ServerReply.Success Then
+                Return ServerReply
+              End If
             Else
               ' A failed schedule load returns before any ledger or PaidValue change.
               Return ServerReply
