@@ -530,8 +530,9 @@ Public Class GroupEquipmentViewModel
             If ParentCollection IsNot Nothing AndAlso ParentCollection.GroupLK Is Nothing Then Return Nothing
             If ParentCollection Is Nothing AndAlso GroupLK Is Nothing Then Return Nothing
             ' The cache is rebuilt only when it is empty or points at an ID other than GroupID.
-            ' When no list entry matches GroupID, the cached value is returned as it stands.
+            ' When no list entry matches GroupID, Nothing is returned.
             If m_GroupID_GroupLK Is Nothing OrElse m_GroupID_GroupLK.ID <> GroupID Then
+                m_GroupID_GroupLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     ' A parent's list is searched when a parent collection exists, the local list
                     ' otherwise. This matches the choice made in the GroupLK getter.
