@@ -303,7 +303,7 @@ Partial Public Class GroupMemberBillingViewModel
             If Bootstrapper.isDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                Return GroupMemberID_GroupMemberLK?.ServiceType
+                Return If(GroupMemberID_GroupMemberLK?.ServiceType, Guid.Empty)
             End If
         End Get
     End Property
@@ -445,7 +445,7 @@ Partial Public Class GroupMemberBillingViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return GroupMemberID_GroupMemberLK?.BlockAllCommunication
+                Return If(GroupMemberID_GroupMemberLK?.BlockAllCommunication, False)
             End If
         End Get
     End Property
@@ -616,7 +616,7 @@ Partial Public Class GroupMemberBillingViewModel
             If Bootstrapper.isDesignMode Then
                 Return 1
             Else
-                Return Me.AcademicYear_AcademicYearLK?.AcademicYearNo
+                Return If(Me.AcademicYear_AcademicYearLK?.AcademicYearNo, 0)
             End If
         End Get
     End Property
@@ -662,7 +662,7 @@ Partial Public Class GroupMemberBillingViewModel
             If Bootstrapper.isDesignMode Then
                 Return CDate("01-Jan-2000")
             Else
-                Return Me.AcademicYear_AcademicYearLK?.DefaultFirstSession
+                Return If(Me.AcademicYear_AcademicYearLK?.DefaultFirstSession, DateTime.MinValue)
             End If
         End Get
     End Property
