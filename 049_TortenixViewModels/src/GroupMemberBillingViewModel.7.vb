@@ -30,7 +30,7 @@ Partial Public Class GroupMemberBillingViewModel
     End Function
 
     Public Async Function EnsurePackage_PackageLKLoaded() As Task
-        If m_Package_PackageLK Is Nothing OrElse (m_Package_PackageLK.ID <> Package) Then
+        If Package.HasValue AndAlso (m_Package_PackageLK Is Nothing OrElse (m_Package_PackageLK.ID <> Package)) Then
             Dim proxy = New PackageProxy()
             ' Package.Value needs Package to hold a value whenever this line runs.
             Dim reply As ServerLKModelReplyContext(Of LKPackageModel) = Await proxy.PackageLookupItemAsync(Package.Value, False)
