@@ -294,6 +294,7 @@ Partial Public Class GroupMemberBillingViewModel
           ' The cached entry is reused only while its ID still equals Bursary1. For example, a
           ' cache holding ID 5 while Bursary1 is 7 causes a new search.
           If m_Bursary1_BursaryLK Is Nothing OrElse m_Bursary1_BursaryLK.ID <> Bursary1 Then
+            m_Bursary1_BursaryLK = Nothing
             If ParentCollection IsNot Nothing Then
               ' A linear search where the first entry with a matching ID wins, so a duplicate ID
               ' later in the list is never picked.
