@@ -509,7 +509,11 @@ Partial Public Class GroupMemberViewModel
 
     Public Overrides ReadOnly Property ActivityServiceType As Guid
         Get
-            Return Me.LKGroupMemberViewModel.ServiceType
+            If Me.LKGroupMemberViewModel IsNot Nothing Then
+                Return Me.LKGroupMemberViewModel.ServiceType
+            Else
+                Return Me.GroupID_ServiceType
+            End If
         End Get
     End Property
 
