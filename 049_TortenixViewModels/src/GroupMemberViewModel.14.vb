@@ -14,15 +14,15 @@ Partial Public Class GroupMemberViewModel
     Public Overrides Async Function LoadLookups() As Task(Of Boolean)
         If (Me.LookupsLoaded) Then Return True
         ' The flag is set before the first await, so a call made while loading is still under way
-        ' returns True with lists not yet filled. A failed load is never retried.
+        ' returns True with lists not yet filled. A failed load clears the flag so it can be retried.
         Me.LookupsLoaded = True
 
         'Load locally used LookupModels
         'Group LK
         Dim GroupProxy As New Tortenix.DataProxy.GroupProxy()
-        ' ConfigureAwait(False) lets the rest of this method, including the RaisePropertyChanged
-        ' calls, run off the caller's synchronization context.
-        Dim GroupReplyContext As ServerLKModelListReplyContext(Of LKGroupModel) = Await GroupProxy.GroupLookupAsync("", False).ConfigureAwait(False)
+        ' The rest of this method, including the RaisePropertyChanged calls, resumes on the
+        ' caller's synchronization context.
+        Dim GroupReplyContext As ServerLKModelListReplyContext(Of LKGroupModel) = Await GroupProxy.GroupLookupAsync("", False)
         Dim GroupLK As New List(Of LKGroupViewModel)()
 
         If GroupReplyContext.Success Then
@@ -33,8 +33,10 @@ Partial Public Class GroupMemberViewModel
             Next
             Me.GroupLK = GroupLK
         Else
-            ' On failure the list is left empty rather than Nothing, and no error is shown.
+            ' On failure the list is left empty rather than Nothing, and the error is shown.
             Me.GroupLK = New List(Of LKGroupViewModel)()
+            DisplayErrorMessage("Error Loading Group Lookup", GroupReplyContext.ErrorContext.ToString())
+            Me.LookupsLoaded = False
         End If
         Me.RaisePropertyChanged("AvailableGroupLK")
         Me.RaisePropertyChanged("Group_DisplayName")
@@ -42,7 +44,7 @@ Partial Public Class GroupMemberViewModel
 
         'Subject LK
         Dim SubjectProxy As New Tortenix.DataProxy.SubjectProxy()
-        Dim SubjectReplyContext As ServerLKModelListReplyContext(Of LKSubjectModel) = Await SubjectProxy.SubjectLookupAsync("", False).ConfigureAwait(False)
+        Dim SubjectReplyContext As ServerLKModelListReplyContext(Of LKSubjectModel) = Await SubjectProxy.SubjectLookupAsync("", False)
         Dim SubjectLK As New List(Of LKSubjectViewModel)()
 
         If SubjectReplyContext.Success Then
@@ -54,6 +56,8 @@ Partial Public Class GroupMemberViewModel
             Me.SubjectLK = SubjectLK
         Else
             Me.SubjectLK = New List(Of LKSubjectViewModel)()
+            DisplayErrorMessage("Error Loading Subject Lookup", SubjectReplyContext.ErrorContext.ToString())
+            Me.LookupsLoaded = False
         End If
         Me.RaisePropertyChanged("AvailableSubjectLK")
         Me.RaisePropertyChanged("Subject_DisplayName")
@@ -61,7 +65,7 @@ Partial Public Class GroupMemberViewModel
 
         'LeaveReason LK
         Dim LeaveReasonProxy As New Tortenix.DataProxy.LeaveReasonProxy()
-        Dim LeaveReasonReplyContext As ServerLKModelListReplyContext(Of LKLeaveReasonModel) = Await LeaveReasonProxy.LeaveReasonLookupAsync("", False).ConfigureAwait(False)
+        Dim LeaveReasonReplyContext As ServerLKModelListReplyContext(Of LKLeaveReasonModel) = Await LeaveReasonProxy.LeaveReasonLookupAsync("", False)
         Dim LeaveReasonLK As New List(Of LKLeaveReasonViewModel)()
 
         If LeaveReasonReplyContext.Success Then
@@ -73,6 +77,8 @@ Partial Public Class GroupMemberViewModel
             Me.LeaveReasonLK = LeaveReasonLK
         Else
             Me.LeaveReasonLK = New List(Of LKLeaveReasonViewModel)()
+            DisplayErrorMessage("Error Loading LeaveReason Lookup", LeaveReasonReplyContext.ErrorContext.ToString())
+            Me.LookupsLoaded = False
         End If
         Me.RaisePropertyChanged("AvailableLeaveReasonLK")
         Me.RaisePropertyChanged("LeaveReason_DisplayName")
@@ -80,7 +86,7 @@ Partial Public Class GroupMemberViewModel
 
         'TortenixForm LK
         Dim TortenixFormProxy As New Tortenix.DataProxy.TortenixFormProxy()
-        Dim TortenixFormReplyContext As ServerLKModelListReplyContext(Of LKTortenixFormModel) = Await TortenixFormProxy.TortenixFormLookupAsync("", False).ConfigureAwait(False)
+        Dim TortenixFormReplyContext As ServerLKModelListReplyContext(Of LKTortenixFormModel) = Await TortenixFormProxy.TortenixFormLookupAsync("", False)
         Dim TortenixFormLK As New List(Of LKTortenixFormViewModel)()
 
         If TortenixFormReplyContext.Success Then
@@ -92,14 +98,16 @@ Partial Public Class GroupMemberViewModel
             Me.TortenixFormLK = TortenixFormLK
         Else
             Me.TortenixFormLK = New List(Of LKTortenixFormViewModel)()
+            DisplayErrorMessage("Error Loading TortenixForm Lookup", TortenixFormReplyContext.ErrorContext.ToString())
+            Me.LookupsLoaded = False
         End If
         Me.RaisePropertyChanged("AvailableTortenixFormLK")
         Me.RaisePropertyChanged("TortenixForm_DisplayName")
         Me.RaisePropertyChanged("AdditionalInformationForm_DisplayName")
 
 
-        ' Returns True even when any of the four lookups failed.
-        Return True
+        ' Returns False when any of the four lookups failed.
+        Return Me.LookupsLoaded
     End Function
 
 
