@@ -505,6 +505,7 @@ Partial Public Class GroupMemberViewModel
       ' only when there is no cached row or GroupID has changed. The search stops at the first
       ' row with a matching ID.
       If m_GroupID_GroupLK Is Nothing OrElse m_GroupID_GroupLK.ID <> GroupID Then
+        m_GroupID_GroupLK = Nothing
         'Try and find the LK in the LK collection and set it.
         If Not ParentCollection Is Nothing Then
           For Each row As LKGroupViewModel In ParentCollection.GroupLK
