@@ -72,7 +72,7 @@ Partial Public Class GroupMemberViewModel
       ' Design-time value only. At run time the value comes from the loaded lookup.
       If Bootstrapper.isDesignMode() Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-      Return AuditionApplicant_AuditionApplicantLK?.Audition
+      Return If(AuditionApplicant_AuditionApplicantLK?.Audition, Guid.Empty)
     End Get
   End Property
 
