@@ -1029,13 +1029,14 @@ Public Class GroupMemberViewModelCollection
 
                     End If
 
-                    ContactTagLK = New List(Of LKContactTagViewModel)
+                    Dim ContactTagList = New List(Of LKContactTagViewModel)
                     For Each ContactTag In ContactTagLookupReply.ModelList
                         Dim ContactTagvm As New LKContactTagViewModel
                         ContactTagvm.LKContactTagModel = ContactTag
-                        ContactTagLK.Add(ContactTagvm)
+                        ContactTagList.Add(ContactTagvm)
 
                     Next
+                    ContactTagLK = ContactTagList
 
                     RaisePropertyChanged("ContactTagLK")
                 End If
