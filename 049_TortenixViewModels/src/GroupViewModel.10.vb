@@ -65,7 +65,7 @@ Partial Public Class GroupViewModel
       If Bootstrapper.isDesignMode = True Then  'dont try and read db values in designmode
         Return 0
       End If
-      Return Me.ServiceType_ServiceTypeLK?.BookingType
+      Return If(Me.ServiceType_ServiceTypeLK?.BookingType, 0)
     End Get
   End Property
   Public ReadOnly Property ServiceType_BookingType_Formatted As String
