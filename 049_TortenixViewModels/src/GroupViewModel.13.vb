@@ -228,8 +228,10 @@ Partial Public Class GroupViewModel
 
             If LKGroupViewModelCollection IsNot Nothing Then
                 LKGroupViewModel = LKGroupViewModelCollection.vmLK.Where(Function(vm) (vm.GroupID = Me.GroupID)).FirstOrDefault
-                Dim LKGroupModel = LKGroupViewModel.LKGroupModel
-                LKGroupViewModelCollection.vmLK.Remove(LKGroupViewModel)
+                If LKGroupViewModel IsNot Nothing Then
+                    Dim LKGroupModel = LKGroupViewModel.LKGroupModel
+                    LKGroupViewModelCollection.vmLK.Remove(LKGroupViewModel)
+                End If
             End If
 
             ' The web delete is sent whether or not a list was supplied.
