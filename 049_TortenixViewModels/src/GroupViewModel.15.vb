@@ -74,7 +74,7 @@ Partial Public Class GroupViewModel
         End If
     End Select
 
-    If Await Me.GroupMemberViewModelCollection.ProcessActivityCommandAsync(Param, Me.ServiceType_ServiceTypeLK.LKServiceTypeModel, Me.GroupDsc) Then
+    If Me.GroupMemberViewModelCollection IsNot Nothing AndAlso Await Me.GroupMemberViewModelCollection.ProcessActivityCommandAsync(Param, Me.ServiceType_ServiceTypeLK.LKServiceTypeModel, Me.GroupDsc) Then
       Me.RefreshToolBar()
       Return New CommandReplyContext(True)
     End If
