@@ -163,6 +163,7 @@ Partial Public Class GroupViewModel
                 ' The cached row is reused while its ID still equals Genre. GenreLK is scanned
                 ' only after Genre changes or while nothing has been cached yet.
                 If m_Genre_GenreLK Is Nothing OrElse m_Genre_GenreLK.ID <> Genre Then
+                    m_Genre_GenreLK = Nothing
                     For Each row As LKGenreViewModel In GenreLK
                         If row.ID = Genre Then
                             m_Genre_GenreLK = row
@@ -336,6 +337,7 @@ Partial Public Class GroupViewModel
                 ' The cached row is reused while its ID still equals ActivityRate, so
                 ' ActivityRateLK is rescanned only after the key changes.
                 If m_ActivityRate_ActivityRateLK Is Nothing OrElse m_ActivityRate_ActivityRateLK.ID <> ActivityRate Then
+                    m_ActivityRate_ActivityRateLK = Nothing
                     For Each row As LKActivityRateViewModel In ActivityRateLK
                         If row.ID = ActivityRate Then
                             m_ActivityRate_ActivityRateLK = row
