@@ -48,6 +48,7 @@ Partial Public Class GroupViewModel
                 ' With no lookup list loaded, Nothing is returned and the cache is left as it is.
                 If VATCodeLK Is Nothing Then Return Nothing
                 If m_VATCode_VATCodeLK Is Nothing OrElse m_VATCode_VATCodeLK.ID <> VATCode Then
+                    m_VATCode_VATCodeLK = Nothing
                     For Each lk As LKVATCodeViewModel In VATCodeLK
                         If lk.ID = VATCode Then
                             m_VATCode_VATCodeLK = lk
@@ -232,6 +233,7 @@ Partial Public Class GroupViewModel
             If Not TeacherID Is Nothing Then
                 If TeacherLK Is Nothing Then Return Nothing
                 If m_TeacherID_TeacherLK Is Nothing OrElse m_TeacherID_TeacherLK.ID <> TeacherID Then
+                    m_TeacherID_TeacherLK = Nothing
                     For Each lk As LKTeacherViewModel In TeacherLK
                         If lk.ID = TeacherID Then
                             m_TeacherID_TeacherLK = lk
