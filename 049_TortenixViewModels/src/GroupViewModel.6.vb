@@ -154,7 +154,7 @@ Partial Public Class GroupViewModel
       If Core.ViewModels.Bootstrapper.isDesignMode Then
         Return False
       End If
-      Return Me.TeacherID_TeacherLK?.VisionModerator
+      Return If(Me.TeacherID_TeacherLK?.VisionModerator, False)
     End Get
   End Property
 
@@ -193,7 +193,7 @@ Partial Public Class GroupViewModel
       If Core.ViewModels.Bootstrapper.isDesignMode Then
         Return False
       End If
-      Return Me.TeacherID_TeacherLK?.VisionAdministrator
+      Return If(Me.TeacherID_TeacherLK?.VisionAdministrator, False)
     End Get
   End Property
 
