@@ -498,12 +498,13 @@ Partial Public Class GroupViewModel
             ' If the ID hasn't been set yet, then retrieve the view model from the list of lookup objects
             If m_ServiceType_ServiceTypeLK Is Nothing OrElse m_ServiceType_ServiceTypeLK.ID <> Me.ServiceType Then
 
+                m_ServiceType_ServiceTypeLK = Nothing
+
                 ' Using a for loop for performance
                 For Each instance In ServiceTypeLK
                     ' The first entry whose ID equals ServiceType wins, and later entries with the
-                    ' same ID are never reached. When nothing matches, the loop leaves the cached
-                    ' field as it was, so the search runs again on every read while the IDs
-                    ' differ.
+                    ' same ID are never reached. When nothing matches, the cached field stays
+                    ' Nothing, so the search runs again on every read.
                     If instance.ID = Me.ServiceType Then
                         m_ServiceType_ServiceTypeLK = instance
                         Exit For
