@@ -378,7 +378,7 @@ Public Class GroupWB
                     End If
                 End If
 
-                If RelationshipType = Guid.Empty Then
+                If RelationshipType = Guid.Empty AndAlso Relationship <> "" Then
                     RelationshipType = Guid.NewGuid
                     Dim RelationshipTypeRec As New ImportRelationshipType
                     RelationshipTypeRec.RelationshipType = RelationshipType
@@ -558,7 +558,7 @@ Public Class GroupWB
 
                         If PackagePart.ModelList.Count > 0 Then
                             Package = PackagePart.ModelList(0).Package
-                            InvoiceTransID = PackagePart.ModelList(0).InvoiceTransID.Value
+                            InvoiceTransID = PackagePart.ModelList(0).InvoiceTransID.GetValueOrDefault
 
                         End If
                     End If
@@ -579,7 +579,10 @@ Public Class GroupWB
                     'Now set up the Invoice Header
                     If InvoiceTransID = Guid.Empty Then
                         InvoiceTransID = Guid.NewGuid
-                        PackageItem.InvoiceTransID = InvoiceTransID
+                        ' A package found on the server is not queued, so a header made for one
+                        ' that has none is not written onto it: each row for that pupil gets an
+                        ' invoice of its own.
+                        If PackageItem IsNot Nothing Then PackageItem.InvoiceTransID = InvoiceTransID
                         Dim InvoiceRec As New ImportInvoice
 
                         InvoiceRec.TransID = InvoiceTransID
@@ -830,9 +833,10 @@ Public Class GroupWB
                             DestRec.MedicalNotes = Rec.MedicalNotes
                             DestRec.ContactModel = Nothing
                             ' The pupil is linked to the parent contact and relationship type
-                            ' saved earlier in this method.
+                            ' saved earlier in this method. A row with no relationship leaves
+                            ' the relationship type unset.
                             DestRec.Contact1ID = Rec.ParentID
-                            DestRec.Contact1RelationshipType = Rec.RelationshipType
+                            If Rec.RelationshipType <> Guid.Empty Then DestRec.Contact1RelationshipType = Rec.RelationshipType
                             Dim PupilResult = Await PupilProxy.UpdatePupilAsync(DestRec, False)
 
                             If Not PupilResult.Success Then
