@@ -480,8 +480,6 @@ Public Class Group_SelectOnLineAvailabilityViewModel
             Dim oldVal = ActivityLevel.HasValue
             If value = False Then
                 ActivityLevel = Nothing
-            Else
-                ActivityLevel = Nothing
             End If
             RaisePropertyChanged("ActivityLevel_IsChecked")
             ' Visibility reads the same value, so the binding is told to re-evaluate it as well.
@@ -568,8 +566,6 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Set(ByVal value As Boolean)
             Dim oldVal = ActivitySection.HasValue
             If value = False Then
-                ActivitySection = Nothing
-            Else
                 ActivitySection = Nothing
             End If
             RaisePropertyChanged("ActivitySection_IsChecked")
