@@ -763,6 +763,7 @@ Partial Public Class HireViewModel
                     ' Repeated reads with an unchanged ID reuse the cached item without another
                     ' loop.
                     If m_AdditionalInformationForm_TortenixFormLK Is Nothing OrElse m_AdditionalInformationForm_TortenixFormLK.ID <> AdditionalInformationForm Then
+                        m_AdditionalInformationForm_TortenixFormLK = Nothing
                         If ParentCollection IsNot Nothing Then
                             ' When attached, the lookup list comes from the parent collection. The
                             ' first item whose ID matches wins, and the loop stops there.
