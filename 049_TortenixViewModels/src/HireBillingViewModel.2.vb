@@ -29,7 +29,7 @@ Partial Public Class HireBillingViewModel
       If Not value Then
         Remission = Nothing
       Else
-        If AvailableRemissionLK.Count = 0 Then
+        If AvailableRemissionLK Is Nothing OrElse AvailableRemissionLK.Count = 0 Then
           ' Remission is not touched here, so the getter still reports unchecked and the checkbox
           ' reverts once the change below is raised.
           DisplayMessage("Select " & Remission_Label, "No 'Remissions' found. Please close this form and define at least one 'Remission' in order to select this option")
