@@ -94,10 +94,10 @@ Partial Public Class HireBillingViewModel
    End Function 'Public Async Function EnsureHireID_HireLKLoaded() As Task
 
    Public Async Function EnsurePackage_PackageLKLoaded() As Task
-      ' When nothing is cached, Package must hold a value, because .Value throws on an empty
-      ' Package. When an item is cached and Package is Nothing, the comparison yields Nothing, the
-      ' If treats that as false, and the cached item is kept.
-      If m_Package_PackageLK Is Nothing OrElse m_Package_PackageLK.ID <> Me.Package Then
+      ' When Package is empty, no lookup is made, because .Value throws on an empty
+      ' Package. When an item is cached and Package is Nothing, nothing is fetched
+      ' and the cached item is kept.
+      If Me.Package.HasValue AndAlso (m_Package_PackageLK Is Nothing OrElse m_Package_PackageLK.ID <> Me.Package) Then
          Dim proxy = New DataProxy.PackageProxy
          Dim stdLKMR = Await proxy.PackageLookupItemAsync(Me.Package.Value, False)
          If Not stdLKMR.Success Then
