@@ -44,9 +44,10 @@ Partial Public Class HireViewModel
         End If
 
         ' The search runs only when the cache is empty or belongs to a different key. A key that
-        ' matches no row leaves the cache as it was.
+        ' matches no row leaves the cache empty.
         If m_ActivityRate_ActivityRateLK Is Nothing OrElse
            m_ActivityRate_ActivityRateLK.ID <> ActivityRate Then
+          m_ActivityRate_ActivityRateLK = Nothing
 
           ' Rows from the collection's shared list are preferred, so every item in one
           ' collection resolves against the same list.
@@ -801,8 +802,8 @@ Partial Public Class HireViewModel
   End Property
 
   ''' <summary>
-  ''' This property is stored in m_MembershipIsExpanded, and the change notification raised below
-  ''' uses the name "MembershipIsExpanded".
+  ''' This property is stored in m_MembershipIsExpanded, and the change notifications raised below
+  ''' use the names "HeaderIsExpanded" and "MembershipIsExpanded".
   ''' </summary>
   Public Property HeaderIsExpanded As Boolean
     Get
@@ -811,6 +812,7 @@ Partial Public Class HireViewModel
     Set(value As Boolean)
       ' The notification is raised only when the stored value actually changes.
       If ChangePropertyValue(Of Boolean)(m_MembershipIsExpanded, value, "") Then
+        RaisePropertyChanged("HeaderIsExpanded")
         RaisePropertyChanged("MembershipIsExpanded")
       End If
     End Set
