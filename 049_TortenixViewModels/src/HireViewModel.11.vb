@@ -237,7 +237,9 @@ Partial Public Class HireViewModel
       ' Status is also written to the lookup model, because ActivityStatusDsc reads the lookup
       ' first and would otherwise keep showing the old status.
       If ChangePropertyValue(Of String)(Status, value) Then
-        LKHireViewModel.LKHireModel.Status = value
+        If LKHireViewModel IsNot Nothing Then
+          LKHireViewModel.LKHireModel.Status = value
+        End If
         RaisePropertyChanged(NameOf(ActivityStatus))
         RaisePropertyChanged(NameOf(ActivityStatusDsc))
       End If
