@@ -124,7 +124,7 @@ Partial Public Class HireViewModel
         '   and imported-by Ids section
         'in the latter case, we only have an Id; and no model
 
-        If (m_Booker_BookerLK Is Nothing) OrElse (m_Booker_BookerLK.ID <> Booker) Then 'we need to load this (again?)
+        If Booker.HasValue AndAlso ((m_Booker_BookerLK Is Nothing) OrElse (m_Booker_BookerLK.ID <> Booker)) Then 'we need to load this (again?)
             ' This reloads when nothing is cached or the cached item's ID no longer matches
             ' Booker. This covers the case where only the Id was set and no model came with
             ' it.
