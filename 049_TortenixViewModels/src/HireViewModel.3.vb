@@ -390,6 +390,7 @@ Partial Public Class HireViewModel
         ' The matched lookup entry is cached and searched again only when the cache is empty or
         ' its ID no longer equals ServiceType, e.g. after ServiceType changes from 3 to 5.
         If m_ServiceType_ServiceTypeLK Is Nothing OrElse m_ServiceType_ServiceTypeLK.ID <> Me.ServiceType Then
+          m_ServiceType_ServiceTypeLK = Nothing
           If ParentCollection IsNot Nothing Then
             For Each lk In ParentCollection.ServiceTypeLK
               If lk.ID = Me.ServiceType Then
