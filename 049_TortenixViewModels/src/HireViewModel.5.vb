@@ -180,6 +180,7 @@ Partial Public Class HireViewModel
       End If
       ' The cache is only rebuilt when it is empty or its ID no longer matches ResourceGroup.
       If m_ResourceGroup_ResourceGroupLK Is Nothing OrElse m_ResourceGroup_ResourceGroupLK.ID <> ResourceGroup Then
+        m_ResourceGroup_ResourceGroupLK = Nothing
         'Find the reference object in the LK list
         If ParentCollection IsNot Nothing Then
           For Each item As LKResourceGroupViewModel In ParentCollection.ResourceGroupLK
@@ -726,7 +727,7 @@ Partial Public Class HireViewModel
 
       ' A missing booker converts to 0. For example, with no booker loaded under Auto in
       ' ViewForm, the test below sees 0 and hides the field.
-      Return Booker_BookerLK?.ContactCategory
+      Return If(Booker_BookerLK?.ContactCategory, 0)
     End Get
   End Property
 
