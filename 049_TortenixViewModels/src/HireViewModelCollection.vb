@@ -958,7 +958,7 @@ Public Class HireViewModelCollection
                             Dim lkContactTagViewModel As LKContactTagViewModel
                             lkContactTagViewModel = New LKContactTagViewModel
                             lkContactTagViewModel.LKContactTagModel = item
-                            ContactTagLK.Add(lkContactTagViewModel)
+                            m_ContactTagLK.Add(lkContactTagViewModel)
                         Next
 
                         RaisePropertyChanged("ContactTagLK")
@@ -989,7 +989,7 @@ Public Class HireViewModelCollection
                             Dim lkTeacherViewModel As LKTeacherViewModel
                             lkTeacherViewModel = New LKTeacherViewModel
                             lkTeacherViewModel.LKTeacherModel = item
-                            TeacherLK.Add(lkTeacherViewModel)
+                            m_TeacherLK.Add(lkTeacherViewModel)
                         Next
 
                         RaisePropertyChanged("TeacherLK")
@@ -1020,7 +1020,7 @@ Public Class HireViewModelCollection
                             Dim lkPupilViewModel As LKPupilViewModel
                             lkPupilViewModel = New LKPupilViewModel
                             lkPupilViewModel.LKPupilModel = item
-                            PupilLK.Add(lkPupilViewModel)
+                            m_PupilLK.Add(lkPupilViewModel)
                         Next
 
                         RaisePropertyChanged("PupilLK")
@@ -1051,7 +1051,7 @@ Public Class HireViewModelCollection
                             Dim lkSchoolViewModel As LKSchoolViewModel
                             lkSchoolViewModel = New LKSchoolViewModel
                             lkSchoolViewModel.LKSchoolModel = item
-                            SchoolLK.Add(lkSchoolViewModel)
+                            m_SchoolLK.Add(lkSchoolViewModel)
                         Next
 
                         RaisePropertyChanged("SchoolLK")
@@ -1082,7 +1082,7 @@ Public Class HireViewModelCollection
                             Dim lkGroupViewModel As LKGroupViewModel
                             lkGroupViewModel = New LKGroupViewModel
                             lkGroupViewModel.LKGroupModel = item
-                            GroupLK.Add(lkGroupViewModel)
+                            m_GroupLK.Add(lkGroupViewModel)
                         Next
 
                         RaisePropertyChanged("GroupLK")
@@ -1113,7 +1113,7 @@ Public Class HireViewModelCollection
                             Dim lkCentreViewModel As LKCentreViewModel
                             lkCentreViewModel = New LKCentreViewModel
                             lkCentreViewModel.LKCentreModel = item
-                            CentreLK.Add(lkCentreViewModel)
+                            m_CentreLK.Add(lkCentreViewModel)
                         Next
 
                         RaisePropertyChanged("CentreLK")
