@@ -28,7 +28,7 @@ Public Class ImportParent
         If ((Title <> "" AndAlso MatchTitle <> "" AndAlso Title = MatchTitle) _
         Or (Title = "" Or MatchTitle = "") _
         Or ((Title <> MatchTitle AndAlso FirstName = MatchFirstName) And FirstName.Length > 1)) _
-        AndAlso (((FirstName <> "" AndAlso (FirstName = MatchFirstName Or ((FirstName.Length = 1 Or MatchFirstName.Length = 1) AndAlso FirstName.Substring(0, 1) = MatchFirstName.Substring(0, 1)))) Or (FirstName.Length < MatchFirstName.Length AndAlso FirstName = MatchFirstName.Substring(0, FirstName.Length)) Or (FirstName.Length > MatchFirstName.Length AndAlso MatchFirstName = FirstName.Substring(0, MatchFirstName.Length)) Or (FirstName = "" And Title <> "")) AndAlso (LastName = MatchLastName)) _
+        AndAlso (((FirstName <> "" AndAlso (FirstName = MatchFirstName Or ((FirstName.Length = 1 Or MatchFirstName.Length = 1) AndAlso MatchFirstName <> "" AndAlso FirstName.Substring(0, 1) = MatchFirstName.Substring(0, 1)))) Or (FirstName.Length < MatchFirstName.Length AndAlso FirstName = MatchFirstName.Substring(0, FirstName.Length)) Or (FirstName.Length > MatchFirstName.Length AndAlso MatchFirstName = FirstName.Substring(0, MatchFirstName.Length)) Or (FirstName = "" And Title <> "")) AndAlso (LastName = MatchLastName)) _
         Then
             ' Only this record's non-blank fields count.
             Return (AddressLine1 <> "" And MatchAddressLine1 = AddressLine1) Or (PrivateEmail <> "" And MatchPrivateEmail = PrivateEmail) Or (LandLine <> "" And MatchLandLine = LandLine) Or (Mobile <> "" And MatchMobile = Mobile)
