@@ -34,7 +34,15 @@ Public Class InsightCompiler
         m_PropertyName = PropertyName
         m_DataType = DataType
         m_FormulaText = FormulaText
-        Return Compile(DataSource, Report.PrimaryReport)
+        Try
+            Return Compile(DataSource, Report.PrimaryReport)
+        Finally
+            m_ReportName = Nothing
+            m_ElementName = Nothing
+            m_PropertyName = Nothing
+            m_DataType = Nothing
+            m_FormulaText = Nothing
+        End Try
     End Function
 
     Public Function Compile(ByVal DataSource As DataSet, ByVal Report As InsightReport) As Boolean
@@ -56,6 +64,7 @@ Public Class InsightCompiler
 
         sb = New StringBuilder("")
 
+        ReportList.Clear()
         ReportList.Add(Report)
 
         FindSubReports(Report)
@@ -73,8 +82,8 @@ Public Class InsightCompiler
 
             results = df.CompileAssemblyFromSource(params, sb.ToString)
 
+            m_oCompilerErrors = results.Errors
             If results.Errors.Count <> 0 Then
-                m_oCompilerErrors = results.Errors
                 Throw New Exception("Compile Errors")
             Else
                 asm = results.CompiledAssembly
