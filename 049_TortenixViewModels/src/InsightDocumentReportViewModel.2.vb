@@ -471,7 +471,7 @@ Partial Public Class InsightDocumentReportViewModel
                                                 shapeRect.Fill = shape.Background
                                                 shapeRect.Stroke = shape.Foreground
                                                 shapeRect.StrokeThickness = 1
-                                                shapeRect.Top = Design.TopMargin + vPagePosition + shape.VertOffset
+                                                shapeRect.Top = Design.TopMargin + vPagePosition + CurrentHeight + shape.VertOffset
                                                 shapeRect.Left = hPagePosition + Design.LeftMargin + shape.HorizOffset
                                                 shapeRect.RadiusX = CType(shape, RectangleShape).RadiusX
                                                 shapeRect.RadiusY = CType(shape, RectangleShape).RadiusY
@@ -480,7 +480,7 @@ Partial Public Class InsightDocumentReportViewModel
                                                 ' tracked, so they can be trimmed at a page break
                                                 ' and continued on the next page.
                                                 If SubArea.Name <> shape.BottomSubArea Then
-                                                    ShapeDrawings.Add(New ShapeDrawing(shape, shapeRect, vPagePosition + CurrentHeight + shape.VertOffset, shape.HorizOffset))
+                                                    ShapeDrawings.Add(New ShapeDrawing(shape, shapeRect, vPagePosition + CurrentHeight + shape.VertOffset, hPagePosition + shape.HorizOffset))
                                                 End If
 
                                             End If
