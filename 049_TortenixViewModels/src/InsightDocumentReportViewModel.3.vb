@@ -56,7 +56,7 @@ Partial Public Class InsightDocumentReportViewModel
                 If FieldData Is Nothing Then
                     RenderLabel.Text = ("")
                 Else
-                    RenderLabel.Text = (String.Format("{0:dd-MMM-yy}", FieldData.ToString))
+                    RenderLabel.Text = (String.Format("{0:dd-MMM-yy}", FieldData))
                 End If
             Else
                 If Field.HeightCanGrow Then
