@@ -376,14 +376,14 @@ Partial Public Class InsightDocumentReportViewModel
                     drPrevReportLine = rowReportLine.Row
                 End If
 
-                ' An abort returns here, before the header and footer evaluation and the link
-                ' reset further down.
-                If Abort Then Return False
+                ' An abort leaves the loop here. The header and footer evaluation is skipped,
+                ' but the link reset further down still runs.
+                If Abort Then Exit For
             Next
 
             'When we have finished looping through the report we 
             '----------------------------------------------------
-            If detailcount <> 0 Then
+            If detailcount <> 0 AndAlso Not Abort Then
 
                 If TypeOf rowReportLine Is DataRow Then
                     ' Groups still open when the data ends were never closed in the loop. Here
@@ -410,6 +410,8 @@ Partial Public Class InsightDocumentReportViewModel
                 firstband.ReportBand = Nothing
                 If firstband.ChildBands.Count <> 0 Then firstband = firstband.ChildBands.Item(0) Else firstband = Nothing
             End While
+
+            If Abort Then Return False
 
             If ListOfErrors.Count Then
                 ' Keys are unique, so each missing-column problem is shown once per run.
