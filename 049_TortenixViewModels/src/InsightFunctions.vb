@@ -99,7 +99,10 @@ Public Class InsightFunctions
         If Design.Header.Name = AreaName Then Return Design.Header
         If Design.Footer.Name = AreaName Then Return Design.Footer
 
-        If Design.ChildBands.Count = 0 Then Return Design.Details(0)
+        If Design.ChildBands.Count = 0 Then
+            If Design.Details.Count <> 0 AndAlso Design.Details(0).Name = AreaName Then Return Design.Details(0)
+            Return Nothing
+        End If
 
         'Else if...we work through the bands looking for a match...
         Dim currBand As Band = Design.ChildBands(0)
