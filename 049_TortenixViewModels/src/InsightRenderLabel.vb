@@ -245,8 +245,8 @@ Public Class InsightRenderLabel
 
       'Top Border Geometry
       If CShort(Me.TopBorder) <> 0 Then
-        ' Each side is extended by one unit toward every neighbouring side that also has a border,
-        ' so the corners meet.
+        ' Each side is extended to the line of every neighbouring side that also has a border (0 on
+        ' the top and left, Width + 2 or Height + 2 on the right and bottom), so the corners meet.
         If CShort(Me.LeftBorder) <> 0 And CShort(Me.RightBorder) <> 0 Then
           'We Continue the line past each end
           TopBorderGeometry = String.Format("M0,0 L{0},0", Me.Width + 2)
@@ -255,7 +255,7 @@ Public Class InsightRenderLabel
           TopBorderGeometry = String.Format("M0,0 L{0},0", Me.Width + 1)
         ElseIf CShort(Me.RightBorder) <> 0 Then
           'Then there is a ight border so continue past that end
-          TopBorderGeometry = String.Format("M1,0 L{0},0", Me.Width + 1)
+          TopBorderGeometry = String.Format("M1,0 L{0},0", Me.Width + 2)
         Else
           TopBorderGeometry = String.Format("M1,0 L{0},0", Me.Width)
         End If
@@ -288,7 +288,7 @@ Public Class InsightRenderLabel
           LeftBorderGeometry = String.Format("M0,0 L0,{0}", Me.Height + 1)
         ElseIf CShort(Me.BottomBorder) <> 0 Then
           'Then there is a ight border so continue past that end
-          LeftBorderGeometry = String.Format("M0,1 L0,{0}", Me.Height + 1)
+          LeftBorderGeometry = String.Format("M0,1 L0,{0}", Me.Height + 2)
         Else
           LeftBorderGeometry = String.Format("M0,1 L0,{0}", Me.Height)
         End If
