@@ -296,9 +296,8 @@ Partial Public Class InsightReport
     End Sub
     ''' <summary>
     ''' This copies a report design. The base copy runs first, then this class's defaults, then the
-    ''' listed properties. SectionPerRecord, SQL, Connection, IncludeReportName,
-    ''' PublishDocumentContactType, Source, SectionBandLevel and TemplateDesign are not copied, so
-    ''' they keep their SetDefaults or unset values.
+    ''' listed properties. PublishDocumentContactType, Source, SectionBandLevel and TemplateDesign
+    ''' are not copied, so they keep their unset values.
     ''' </summary>
     Public Sub New(ByVal ReportDesign As InsightReport)
         MyBase.New(ReportDesign)
@@ -312,6 +311,10 @@ Partial Public Class InsightReport
         ReportSource = ReportDesign.ReportSource
         EvaluateClassInstance = ReportDesign.EvaluateClassInstance
         PublishDocumentKey = ReportDesign.PublishDocumentKey
+        SectionPerRecord = ReportDesign.SectionPerRecord
+        SQL = ReportDesign.SQL
+        Connection = ReportDesign.Connection
+        IncludeReportName = ReportDesign.IncludeReportName
         ' isReport is always true for this type, so only TemplateDesign decides. The template's
         ' page header and footer sub-areas are appended in template order to whatever sub-areas
         ' this report already has.
