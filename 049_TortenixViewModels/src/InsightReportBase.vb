@@ -306,13 +306,13 @@ Public MustInherit Class InsightReportBase
 
         Else
             ' Anything that is neither report nor template is treated as a sub-report. The walk
-            ' follows Parent until a report is found, so a chain without a report ancestor ends in
+            ' follows Parent until a report or template is found, so a chain without either ends in
             ' a NullReferenceException.
             Dim Obj As InsightReportBase = CType(Me, InsightSubReport).Parent
-            While Not Obj.isReport
+            While Not Obj.isReportOrTemplate
                 Obj = Obj.Parent
             End While
-            Return CType(Obj, InsightReportShared)
+            Return Obj.PrimaryReport()
 
         End If
     End Function
