@@ -256,6 +256,7 @@ Public Class InsightReportShared
         Me.Name = ReportDesign.Name
         Me.PageOrientation = ReportDesign.PageOrientation
         Me.PageSizeName = ReportDesign.PageSizeName
+        Me.Watermark = ReportDesign.Watermark
         Me.ReportLayoutType = ReportDesign.ReportLayoutType
         Me.VersionMajor = ReportDesign.VersionMajor
         Me.VersionMinor = ReportDesign.VersionMinor
