@@ -97,10 +97,14 @@ Public Class InsightSubReport
     MyBase.New(ReportDesign)
     Me.Parent = ParentReport
     ' Runs after the base copy, so every value SetDefaults assigns replaces what came from
-    ' ReportDesign. Only the mode and name are set again afterwards.
+    ' ReportDesign. The mode, name, height, link filter and display-if-no-data setting are set
+    ' again afterwards.
     SetDefaults()
     Me.ReportMode = ReportModeEnum.Production
     Me.Name = ReportDesign.Name
+    Me.PageHeight = ReportDesign.PageHeight
+    Me.LinkFilter = ReportDesign.LinkFilter
+    Me.DisplayIfNoData = ReportDesign.DisplayIfNoData
 
   End Sub
 
@@ -128,6 +132,7 @@ Public Class InsightSubReport
     InsightSubReportClonedObject.PageHeight = Me.PageHeight
     InsightSubReportClonedObject.DynamicHeight = Me.DynamicHeight
     InsightSubReportClonedObject.DisplayIfNoData = Me.DisplayIfNoData
+    InsightSubReportClonedObject.LinkFilter = Me.LinkFilter
 
     'Flatten Any Details onto the header
     InsightSubReportClonedObject.EvaluateClassInstance = Me.EvaluateClassInstance
