@@ -435,6 +435,8 @@ Public Class InsightViewModel
                 If CurrentWorkspace.WorkspaceType = WorkspaceTypeEnum.Welcome Then Result = True
             Case "OpenWorkspace"
                 If CurrentWorkspace.WorkspaceType = WorkspaceTypeEnum.Welcome Then Result = True
+            Case "SaveWorkspace"
+                If CurrentWorkspace.WorkspaceType = WorkspaceTypeEnum.Data Then Result = True
             Case "SaveWorkspaceAs"
                 If CurrentWorkspace.WorkspaceType = WorkspaceTypeEnum.Data Then Result = True
 
@@ -574,6 +576,7 @@ Public Class InsightViewModel
             Return False
         End If
 
+        Dim WVM As InsightWorkspaceViewModel = Nothing
         Try
             '' Find a unique Workspace name
             Dim WorkspaceName = $"{Rep.ReportDefinitionName} - Collection"
@@ -592,7 +595,7 @@ Public Class InsightViewModel
             Loop
 
             ''Init Data Workspace view model to correct index
-            Dim WVM As New InsightWorkspaceViewModel(Me, WorkspaceName)
+            WVM = New InsightWorkspaceViewModel(Me, WorkspaceName)
             Me.WorkspaceViewModels.Add(WVM)
 
             ''Init Insight Doc Data View Model
@@ -636,12 +639,16 @@ Public Class InsightViewModel
                 RefreshViewToolBar()
                 Return True
             Else
+                ProgressStage = ""
+                Me.WorkspaceViewModels.Remove(WVM)
                 Return False
             End If
 
         Catch ex As Exception
             ' Any exception while building or generating is shown under "Display Data" and
             ' reported as False.
+            ProgressStage = ""
+            If WVM IsNot Nothing Then Me.WorkspaceViewModels.Remove(WVM)
             DisplayErrorMessage("Display Data", ex.Message)
             Return False
         End Try
