@@ -38,7 +38,7 @@ Public Class InsightWorkspaceViewModel
         End Get
         Set(value As ObservableCollection(Of InsightDocumentCollectionViewModel))
             If ChangePropertyValue(m_InsightDocumentCollectionViewModels, value) Then
-                RaisePropertyChanged("DataCollections")
+                RaisePropertyChanged("InsightDocumentCollectionViewModels")
             End If
         End Set
     End Property
