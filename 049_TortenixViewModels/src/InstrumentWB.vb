@@ -647,7 +647,7 @@ Public Class InstrumentWB
             End If
             If rpyc.ModelList.Count > 0 Then
               Package = rpyc.ModelList(0).Package
-              InvoiceTransID = pay.InvoiceTransID
+              InvoiceTransID = rpyc.ModelList(0).InvoiceTransID
             End If
           End If
           If Package = Guid.Empty Then
@@ -694,9 +694,10 @@ Public Class InstrumentWB
   End Function
 
   Public Overrides Async Function CommitDependencyRecords(Parent As DataImportViewModel, ProgressAction As Action(Of Integer, Integer, String), ErrorAction As Action(Of String)) As System.Threading.Tasks.Task(Of Boolean)
-    ' Dependency records are written in reference order. Categories come before groups, groups
-    ' before types, contacts before debtors and pupils, and invoices before the packages that
-    ' point at them. Swapping sections would save records whose targets do not yet exist.
+    ' Dependency records are written in reference order. Categories and charges come before
+    ' groups, groups before types, contacts before debtors and pupils, and invoices before the
+    ' packages that point at them. Swapping sections would save records whose targets do not yet
+    ' exist.
     Dim rlist As List(Of IImportLinkedList)
     If Parent.LinkModels.ContainsKey("ResourceCategory") Then
       rlist = Parent.LinkModels("ResourceCategory")
@@ -718,6 +719,24 @@ Public Class InstrumentWB
       End Using
     End If
 
+    Dim calist As List(Of IImportLinkedList)
+    If Parent.LinkModels.ContainsKey("ActivityRate") Then
+      calist = Parent.LinkModels("ActivityRate")
+      Using rp As New ActivityRateProxy
+        ProgressAction(calist.Count, 0, "Charges")
+        For Each u As ImportActivityRate In calist
+          ProgressAction(0, -1, "")
+          Dim im As New Tortenix.Models.ActivityRateModel
+          im.ActivityRate = u.ActivityRate
+          im.ActivityRateDsc = u.ActivityRateDsc
+          im.ActivityRateChargeBasis = "P"
+          im.ActivityRateType = "H"
+          Dim rc = Await rp.UpdateActivityRateAsync(im, False)
+          If Not rc.Success Then ErrorAction("Commit failed " + rc.ErrorContext.Message) : Return False
+        Next
+      End Using
+    End If
+
     Dim gplist As List(Of IImportLinkedList)
     If Parent.LinkModels.ContainsKey("ResourceGroup") Then
       gplist = Parent.LinkModels("ResourceGroup")
@@ -729,6 +748,7 @@ Public Class InstrumentWB
           im.ResourceGroup = u.ResourceGroup
           im.ResourceCategory = u.ResourceCategory
           im.ResourceGroupDsc = u.ResourceGroupDsc
+          If u.ActivityRate <> Guid.Empty Then im.ActivityRate = u.ActivityRate
           ' Ledger and VAT codes come from the import settings. These are the same values CrossRef
           ' stored on the queued group.
           im.LedgerCode = Parent.LedgerCode
@@ -751,24 +771,6 @@ Public Class InstrumentWB
           im.ResourceGroup = u.ResourceGroup
           im.ResourceTypeDsc = u.ResourceTypeDsc
           Dim rc = Await rp.UpdateResourceTypeAsync(im, False)
-          If Not rc.Success Then ErrorAction("Commit failed " + rc.ErrorContext.Message) : Return False
-        Next
-      End Using
-    End If
-
-    Dim calist As List(Of IImportLinkedList)
-    If Parent.LinkModels.ContainsKey("ActivityRate") Then
-      calist = Parent.LinkModels("ActivityRate")
-      Using rp As New ActivityRateProxy
-        ProgressAction(calist.Count, 0, "Charges")
-        For Each u As ImportActivityRate In calist
-          ProgressAction(0, -1, "")
-          Dim im As New Tortenix.Models.ActivityRateModel
-          im.ActivityRate = u.ActivityRate
-          im.ActivityRateDsc = u.ActivityRateDsc
-          im.ActivityRateChargeBasis = "P"
-          im.ActivityRateType = "H"
-          Dim rc = Await rp.UpdateActivityRateAsync(im, False)
           If Not rc.Success Then ErrorAction("Commit failed " + rc.ErrorContext.Message) : Return False
         Next
       End Using
