@@ -920,7 +920,7 @@ Public Class IssueEventAttachmentViewModel
                 ' fetch. The link is scoped to the current customer's number and the attachment
                 ' container.
                 Task.Run(Async Function() As Task
-                             Dim file = "8444b4e0-0bc3-4697-9b08-d9052484490f.png"
+                             Dim file = AttachmentID.ToString()
                              Dim strCustomerNo As String = CurrentCustomer.CustomerNo.ToString()
                              Dim proxy As New AzureBlobManagerProxy()
                              Dim container As String = "IssueAttachments"
