@@ -111,14 +111,14 @@ Public Class IssueEventAttachmentViewModelCollection
     Public ReadOnly Property OnFirstAttachment
         Get
             ' Returns False when the filtered list is Nothing. A filtered list that is empty but
-            ' not Nothing makes First throw.
-            If vmFilteredList IsNot Nothing AndAlso Me.CurrentListViewModel Is vmFilteredList.First Then Return True Else Return False
+            ' not Nothing also returns False.
+            If vmFilteredList IsNot Nothing AndAlso vmFilteredList.Any AndAlso Me.CurrentListViewModel Is vmFilteredList.First Then Return True Else Return False
         End Get
     End Property
 
     Public ReadOnly Property OnLastAttachment
         Get
-            If vmFilteredList IsNot Nothing AndAlso Me.CurrentListViewModel Is vmFilteredList.Last Then Return True Else Return False
+            If vmFilteredList IsNot Nothing AndAlso vmFilteredList.Any AndAlso Me.CurrentListViewModel Is vmFilteredList.Last Then Return True Else Return False
         End Get
     End Property
 
