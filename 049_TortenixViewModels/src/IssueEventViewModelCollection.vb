@@ -288,10 +288,12 @@ Public Class IssueEventViewModelCollection
             Me.ExpandAttachmentAreaBy = 0
             ' The load is started and not awaited, so this method returns before the attachments
             ' arrive; AttachmentViewVisible is raised only after the load finishes.
-            Task.Run(Async Function()
-                         Await CurrentListViewModel.LoadAttachments(OperationMode)
-                         Me.RaisePropertyChanged("AttachmentViewVisible")
-                     End Function)
+            Dim SelectedEvent = CurrentListViewModel
+            Dim LoadSelectedAttachments As Func(Of Task) = Async Function()
+                                                               Await SelectedEvent.LoadAttachments(OperationMode)
+                                                               Me.RaisePropertyChanged("AttachmentViewVisible")
+                                                           End Function
+            LoadSelectedAttachments()
         End If
     End Sub
 #End Region
