@@ -772,7 +772,7 @@ Public Class IssueTeamMemberViewModel
     End Get
     Set(value As List(Of LKUserViewModel))
       If ChangePropertyValue(Of List(Of LKUserViewModel))(m_UserLK, value, "") Then
-        RaisePropertyChanged("User")
+        RaisePropertyChanged(NameOf(UserID))
       End If
 
     End Set
@@ -831,6 +831,7 @@ Public Class IssueTeamMemberViewModel
       ' The cache is refreshed only when empty or when its ID differs from UserID. Setting
       ' UserID therefore makes the next read search again.
       If m_UserID_UserLK Is Nothing OrElse m_UserID_UserLK.ID <> UserID Then
+        m_UserID_UserLK = Nothing
         If ParentCollection IsNot Nothing Then
           For Each vm In ParentCollection.UserLK
             If vm.ID = UserID Then
