@@ -87,6 +87,7 @@ Partial Public Class IssueViewModel
         End Get
         Set(value As List(Of LKIssueSeverityViewModel))
             If Me.ChangePropertyValue(m_IssueSeverityLK, value, "") Then
+                Me.RaisePropertyChanged(NameOf(IssueSeverityLK))
                 Me.RaisePropertyChanged(NameOf(IssueSeverity))
             End If
         End Set
