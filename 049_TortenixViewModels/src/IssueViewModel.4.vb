@@ -332,6 +332,7 @@ Partial Public Class IssueViewModel
       ' cost a single comparison.
       If m_IssueSeverity_IssueSeverityLK Is Nothing OrElse
          m_IssueSeverity_IssueSeverityLK.ID <> IssueSeverity Then
+        m_IssueSeverity_IssueSeverityLK = Nothing
         If ParentCollection IsNot Nothing Then
           ' The first entry whose ID matches wins; later entries with the same ID are never
           ' reached.
@@ -569,6 +570,7 @@ Partial Public Class IssueViewModel
 
         If m_IssueClassification_IssueClassificationLK Is Nothing OrElse
            m_IssueClassification_IssueClassificationLK.ID <> IssueClassification Then
+          m_IssueClassification_IssueClassificationLK = Nothing
           If ParentCollection IsNot Nothing Then
             For Each LKIssueClassification In ParentCollection.IssueClassificationLK
               If LKIssueClassification.ID = IssueClassification Then
