@@ -1155,6 +1155,7 @@ Public Class IssueViewModelCollection
       Next
 
       RaisePropertyChanged("NoOfIssuesByUser")
+      RaisePropertyChanged("NoOfIssuesByArea")
       RaisePropertyChanged("NoOfIssuesByClassification")
       RaisePropertyChanged("RatingByUser")
       RaisePropertyChanged("UserByCategorySeriesSource")
