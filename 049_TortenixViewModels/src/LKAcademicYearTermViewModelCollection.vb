@@ -84,13 +84,17 @@ Public Class LKAcademicYearTermViewModelCollection
 
     Public Sub SetSelected(ByVal Index As Integer)
 
-        If Index = -1 Then
+        Dim _Filtered As IEnumerable(Of LKAcademicYearTermViewModel) = vmFilteredLK
+
+        If _Filtered Is Nothing Then
+            CurrentLKModel = Nothing
+        ElseIf Index = -1 Then
             ' The first visible, non-archived item in the filtered list, or Nothing if there is
             ' none.
-            CurrentLKModel = vmFilteredLK.Where(Function(x) (x.ShowItem) And Not x.Archive).FirstOrDefault
+            CurrentLKModel = _Filtered.Where(Function(x) (x.ShowItem) And Not x.Archive).FirstOrDefault
         Else
             ' Index is a position in the filtered, capped list, not in vmLK.
-            CurrentLKModel = vmFilteredLK(Index)
+            CurrentLKModel = _Filtered(Index)
         End If
 
     End Sub
