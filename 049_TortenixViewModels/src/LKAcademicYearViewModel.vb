@@ -82,9 +82,10 @@ Public Class LKAcademicYearViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ByVal ID As System.Guid)
         ' Searches the full vmLK, not the filtered view, so items hidden by the filter or by
         ' the archive flag can still be refreshed.
+        If Me.vmLK Is Nothing Then Return
         Dim _vmlk As LKAcademicYearViewModel = Me.vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
         Dim _Value As String = ""
-        _vmlk.LookupChanged(_Value)
+        If _vmlk IsNot Nothing Then _vmlk.LookupChanged(_Value)
     End Sub
 
 
