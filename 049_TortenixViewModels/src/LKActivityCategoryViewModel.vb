@@ -89,7 +89,7 @@ Public Class LKActivityCategoryViewModelCollection
         ' The search covers the full list, not the filtered one, so items hidden by the filter
         ' or the take limit can still be refreshed.
         Dim LK As LKActivityCategoryViewModel = vmLK.Where(Function(x) x.ID = ID).FirstOrDefault()
-        LK.LookupChanged("")
+        If LK IsNot Nothing Then LK.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
