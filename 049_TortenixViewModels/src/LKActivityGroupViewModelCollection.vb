@@ -32,9 +32,9 @@ Public Class LKActivityGroupViewModelCollection
 					End If
 				Else
 					If EnsembleViewModel.IncludeArchive Then
-						Return vmLK.Where(Function(x) x.ActivityGroupDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+						Return vmLK.Where(Function(x) x.ActivityGroupDsc IsNot Nothing AndAlso x.ActivityGroupDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
 					Else
-						Return vmLK.Where(Function(x) x.ActivityGroupDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
+						Return vmLK.Where(Function(x) x.ActivityGroupDsc IsNot Nothing AndAlso x.ActivityGroupDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
 					End If
 				End If
 
@@ -75,7 +75,7 @@ Public Class LKActivityGroupViewModelCollection
 	End Sub
 
 	Public Overrides Sub RefreshModifiedItem(ID As Guid)
-		Me.vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+		Me.vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
 	End Sub
 
 	Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "",
