@@ -4,11 +4,13 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.DataProxy
 Imports Tortenix.Models
 Imports System.Runtime.InteropServices
+Imports System.Threading
 Imports Zendevio.ViewModels
 
 Public Class LKActivityPlanViewModelCollection
   Inherits LKBaseViewModelCollection
   Private m_vmLK As ObservableCollection(Of LKActivityPlanViewModel)
+  Private m_loadVersion As Integer
 
 #Region "Public Properties"
   Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKActivityPlanViewModel)
@@ -78,7 +80,13 @@ Public Class LKActivityPlanViewModelCollection
 #Region "Overrides"
   Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMaster As Boolean = False) As Task(Of ServerReplyContext)
     Dim proxy As New ActivityPlanProxy
+    Dim version As Integer = Interlocked.Increment(m_loadVersion)
     Dim serverReply As ServerLKModelListReplyContext(Of LKActivityPlanModel) = Await proxy.ActivityPlanLookupAsync(Predicate, UseMaster)
+
+    ' A reply for a load that has since been superseded is not applied.
+    If version <> Volatile.Read(m_loadVersion) Then
+      Return serverReply
+    End If
 
     If serverReply.Success = False Then
       ' A failed reply leaves an empty collection rather than Nothing. This stops the getter
@@ -115,6 +123,9 @@ Public Class LKActivityPlanViewModelCollection
   End Function
 
   Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
+    If VMLK Is Nothing Then
+      Return
+    End If
     Dim LK = (From x In VMLK
              Where x.ID = ID).FirstOrDefault
     If LK IsNot Nothing Then
@@ -124,6 +135,7 @@ Public Class LKActivityPlanViewModelCollection
 
   Public Overrides Sub FilterChanged()
     ' Clearing the list makes the next read of VMFilteredLK load again with the new filter.
+    Interlocked.Increment(m_loadVersion)
     VMLK = Nothing
   End Sub
 #End Region
