@@ -53,6 +53,8 @@ Public Class LKActivityPlanYearViewModelCollection
         End Get
     End Property
 
+    Private m_LoadVersion As Integer
+
     Private m_vmLK As ObservableCollection(Of LKActivityPlanYearViewModel)
     Public Property vmLK As ObservableCollection(Of LKActivityPlanYearViewModel)
         Get
@@ -85,18 +87,24 @@ Public Class LKActivityPlanYearViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
         ' Clearing the list makes the next read of vmFilteredLK load again for the new filter.
+        Threading.Interlocked.Increment(m_LoadVersion)
         vmLK = Nothing
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
         Dim proxyLookup As New ActivityPlanYearProxy
 
+        Dim loadVersion As Integer = Threading.Volatile.Read(m_LoadVersion)
+
         Dim srclk = Await proxyLookup.ActivityPlanYearLookupAsync(Predicate, UseMaster)
+
+        ' Results requested before the latest filter change are no longer current.
+        If loadVersion <> Threading.Volatile.Read(m_LoadVersion) Then Return srclk
 
         ' A failed reply still leaves an empty list, so vmLK is not Nothing and the getter does
         ' not start another load.
