@@ -78,7 +78,7 @@ Public Class LKAreaViewModelCollection : Inherits LKBaseViewModelCollection
     End Function
     Public Sub SetSelected(Index As Integer)
         If Index = -1 Then
-            Me.CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
+            If vmFilteredLK IsNot Nothing Then Me.CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
         Else
             ' Index counts positions in the filtered, capped list, not in vmLK.
             Me.CurrentLKModel = vmFilteredLK(Index)
@@ -87,7 +87,7 @@ Public Class LKAreaViewModelCollection : Inherits LKBaseViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         ' The search covers all of vmLK, so entries hidden by the filter or archive setting
         ' are refreshed too.
-        Dim LK = vmLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        LK.LookupChanged()
+        Dim LK = vmLK?.Where(Function(x) x.ID = ID).FirstOrDefault
+        LK?.LookupChanged()
     End Sub
 End Class
