@@ -135,12 +135,12 @@ Public Class LKAssessmentViewModelCollection
     Public Overrides Function GetFilteredLKList() As IEnumerable(Of LKBaseViewModel)
 
         If IncludeArchive Then
-            ' The cap applies before sorting. With a cap of 2 and positions 3, 1, 2 in load
-            ' order, the result holds positions 1 and 3.
-            Return vmLK.Where(Function(x) x.AssessmentCode.ToLower().StartsWith(LKFilter.ToLower())).Take(LookupTakeNo).OrderBy(Function(x) x.Position)
+            ' The cap applies after sorting. With a cap of 2 and positions 3, 1, 2 in load
+            ' order, the result holds positions 1 and 2.
+            Return vmLK.Where(Function(x) x.AssessmentCode.ToLower().StartsWith(LKFilter.ToLower())).OrderBy(Function(x) x.Position).Take(LookupTakeNo)
 
         Else
-            Return vmLK.Where(Function(x) x.AssessmentCode.ToLower().StartsWith(LKFilter.ToLower()) AndAlso Not x.Archive).Take(LookupTakeNo).OrderBy(Function(x) x.Position)
+            Return vmLK.Where(Function(x) x.AssessmentCode.ToLower().StartsWith(LKFilter.ToLower()) AndAlso Not x.Archive).OrderBy(Function(x) x.Position).Take(LookupTakeNo)
         End If
 
     End Function
