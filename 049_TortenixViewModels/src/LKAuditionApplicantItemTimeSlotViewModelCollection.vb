@@ -90,8 +90,9 @@ Public Class LKAuditionApplicantItemTimeSlotViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ByVal ID As System.Guid)
+        If vmLK Is Nothing Then Return
         Dim LK = (From a In vmLK Where a.ID = ID).FirstOrDefault()
-        LK.LookupChanged("")
+        If LK IsNot Nothing Then LK.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
