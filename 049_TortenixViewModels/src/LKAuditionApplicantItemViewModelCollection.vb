@@ -14,14 +14,21 @@ Public Class LKAuditionApplicantItemViewModelCollection
             Try
                 If vmLK Is Nothing Then
                     If Not LoadLargeTableLKRecords() Then
-                        If LKFilter.Length >= 3 Then
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
                             ' The search runs in the background while this read returns Nothing;
                             ' the change notice afterwards makes bindings read the loaded list.
+                            ' Reads made while a search for the same filter is running start no other.
+                            Dim Filter As String = LKFilter
+                            m_LoadingFilter = Filter
                             Task.Run(Async Function() As Task
-                                         ' Single quotes are doubled so the typed text stays
-                                         ' inside the quoted pattern, and the trailing % matches
-                                         ' names starting with it, e.g. O'Br becomes 'O''Br%'.
-                                         Await LoadLookupItemsAsync("AuditionApplicant like '" & LKFilter.Replace("'", "''") & "%'", False)
+                                         Try
+                                             ' Single quotes are doubled so the typed text stays
+                                             ' inside the quoted pattern, and the trailing % matches
+                                             ' names starting with it, e.g. O'Br becomes 'O''Br%'.
+                                             Await LoadLookupItemsAsync("AuditionApplicant like '" & Filter.Replace("'", "''") & "%'", False)
+                                         Finally
+                                             If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                         End Try
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
@@ -68,6 +75,7 @@ Public Class LKAuditionApplicantItemViewModelCollection
         End Set
     End Property
     Private m_vmLK As ObservableCollection(Of LKAuditionApplicantItemViewModel)
+    Private m_LoadingFilter As String
 
     Private Sub ListChanged(sender As Object, e As EventArgs)
     End Sub
@@ -83,7 +91,7 @@ Public Class LKAuditionApplicantItemViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Call (From LK In vmLK Where LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK?.FirstOrDefault(Function(LK) LK.ID = ID)?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
