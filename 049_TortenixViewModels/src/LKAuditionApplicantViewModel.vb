@@ -310,9 +310,9 @@ Partial Public Class LKAuditionApplicantViewModel
     Public ReadOnly Property ApplicationDateTime As Date Implements ILKAuditionApplicantViewModel.ApplicationDateTime
         Get
             If Bootstrapper.isDesignMode OrElse LKAuditionApplicantModel Is Nothing Then
-                ' ApplicationDateTime is not nullable, so a placeholder date is needed here. CDate
-                ' reads the string using the current culture's date rules.
-                ApplicationDateTime = CDate("01-Jan-2000")
+                ' ApplicationDateTime is not nullable, so a placeholder date is needed here. It is
+                ' built from its parts, so the current culture's date rules do not apply.
+                ApplicationDateTime = New Date(2000, 1, 1)
             Else
                 ApplicationDateTime = LKAuditionApplicantModel.ApplicationDateTime
             End If
