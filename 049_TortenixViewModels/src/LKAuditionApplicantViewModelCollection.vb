@@ -26,7 +26,7 @@ Public Class LKAuditionApplicantViewModelCollection
         End If
 
         ' A non-Nothing result here is returned instead of the archive filter and cap below.
-        Dim dList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+        Dim dList As IEnumerable(Of LKAuditionApplicantViewModel) = GetFilteredLKList()
         If ( dList IsNot Nothing ) Then
           Return dList
         End If
@@ -63,14 +63,14 @@ Public Class LKAuditionApplicantViewModelCollection
 
   Public Sub SetSelected(Index As Integer)
     If ( Index = -1 ) Then
-      CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
+      CurrentLKModel = vmFilteredLK?.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
     Else
       CurrentLKModel = vmFilteredLK(Index)
     End If
   End Sub
 
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
-    vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+    vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault()?.LookupChanged("")
   End Sub
   '/////////////////////////////////////////////////////
   Public Overrides Sub FilterChanged()
