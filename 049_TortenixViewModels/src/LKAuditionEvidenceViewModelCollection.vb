@@ -19,12 +19,18 @@ Public Class LKAuditionEvidenceViewModelCollection
                 If vmLK Is Nothing Then
                     If Not LoadLargeTableLKRecords() Then
                         ' A search starts only once the filter has at least three characters.
-                        If Not LKFilter.Length < 3 Then
+                        If Not LKFilter.Length < 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim Filter As String = LKFilter
+                            m_LoadingFilter = Filter
                             Task.Run(Async Function()
                                          ' Doubling each single quote keeps a name such as O'Neil
                                          ' inside the quoted value. The trailing % matches names
                                          ' that start with the filter.
-                                         Await LoadLookupItemsAsync("AuditionApplicant like '" & LKFilter.Replace("'", "''") & "%'")
+                                         Try
+                                             Await LoadLookupItemsAsync("AuditionApplicant like '" & Filter.Replace("'", "''") & "%'")
+                                         Finally
+                                             If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                         End Try
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
@@ -60,6 +66,7 @@ Public Class LKAuditionEvidenceViewModelCollection
         End Set
     End Property
     Private m_vmLK As ObservableCollection(Of LKAuditionEvidenceViewModel)
+    Private m_LoadingFilter As String
     Private Sub ListChanged(sender As Object, e As System.EventArgs)
     End Sub
 
@@ -74,7 +81,7 @@ Public Class LKAuditionEvidenceViewModelCollection
 
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
