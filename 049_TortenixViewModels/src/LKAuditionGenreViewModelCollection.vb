@@ -38,7 +38,7 @@ Public Class LKAuditionGenreViewModelCollection
 
 
                 'Return list of Filtered ViewModels
-                Dim vmContacts As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim vmContacts As IEnumerable(Of LKAuditionGenreViewModel) = GetFilteredLKList()
 
                 If vmContacts IsNot Nothing Then
                     Return vmContacts
