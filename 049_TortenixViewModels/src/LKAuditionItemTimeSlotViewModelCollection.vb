@@ -25,7 +25,7 @@ Public Class LKAuditionItemTimeSlotViewModelCollection
                     End If
                 Else
 
-                    Dim f As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim f As IEnumerable(Of LKAuditionItemTimeSlotViewModel) = GetFilteredLKList()
                     If f IsNot Nothing Then
                         Return f
                     Else
@@ -67,9 +67,10 @@ Public Class LKAuditionItemTimeSlotViewModelCollection
 
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If vmLK Is Nothing Then Return
         Dim vmLKItem As LKAuditionItemTimeSlotViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
 
-        vmLKItem.LookupChanged("")
+        If vmLKItem IsNot Nothing Then vmLKItem.LookupChanged("")
     End Sub
     Public Overrides Sub FilterChanged()
 
