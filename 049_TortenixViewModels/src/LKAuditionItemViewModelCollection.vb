@@ -17,11 +17,14 @@ Public Class LKAuditionItemViewModelCollection
                     ' characters are typed. Nothing is returned meanwhile, and
                     ' LoadFilteredItemsAsync raises the change so the binding reads again.
                     If Not LoadLargeTableLKRecords() Then
-                        If LKFilter.Length >= 3 Then Task.Run(AddressOf LoadFilteredItemsAsync).ConfigureAwait(False)
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            m_LoadingFilter = LKFilter
+                            Task.Run(AddressOf LoadFilteredItemsAsync).ConfigureAwait(False)
+                        End If
                     End If
                     Return Nothing
                 End If
-                Dim L As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim L As IEnumerable(Of LKAuditionItemViewModel) = GetFilteredLKList()
                 If L IsNot Nothing Then
                     Return L
                 Else
@@ -42,6 +45,8 @@ Public Class LKAuditionItemViewModelCollection
     End Property
 
     Private m_vmLK As ObservableCollection(Of LKAuditionItemViewModel)
+    Private m_LoadingFilter As String
+    Private m_LoadNo As Integer
     Public Property vmLK As ObservableCollection(Of LKAuditionItemViewModel)
         Get
             Return m_vmLK
@@ -76,7 +81,7 @@ Public Class LKAuditionItemViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         'updated 18-Jun-21
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
     ''' <summary>
@@ -84,13 +89,19 @@ Public Class LKAuditionItemViewModelCollection
     ''' </summary>
     Public Overrides Sub FilterChanged()
         'updated 18-Jun-21
+        System.Threading.Interlocked.Increment(m_LoadNo)
         vmLK = Nothing
     End Sub
 
     Private Async Function LoadFilteredItemsAsync() As Task
         'previously called GetDBItems
         'updated 29-Oct-20
-        Await LoadLookupItemsAsync(String.Concat("AuditionItemDsc like '", LKFilter.Replace("'", "''"), "%'"), False)
+        Dim Filter As String = If(m_LoadingFilter, LKFilter)
+        Try
+            Await LoadLookupItemsAsync(String.Concat("AuditionItemDsc like '", Filter.Replace("'", "''"), "%'"), False)
+        Finally
+            If Filter = m_LoadingFilter Then m_LoadingFilter = Nothing
+        End Try
         RaisePropertyChanged("vmFilteredLK")
     End Function
 
@@ -98,7 +109,10 @@ Public Class LKAuditionItemViewModelCollection
 
         Dim SR As ServerLKModelListReplyContext(Of LKAuditionItemModel)
         Dim pxy As New AuditionItemProxy
+        Dim LoadNo As Integer = System.Threading.Interlocked.Increment(m_LoadNo)
         SR = Await pxy.AuditionItemLookupAsync(Predicate, UseMaster)
+        ' A newer load or a filter change supersedes this result.
+        If LoadNo <> m_LoadNo Then Return SR
 
         If Not SR.Success Then
             ' A failed load still leaves an empty list, not Nothing, so vmFilteredLK does not
