@@ -76,7 +76,7 @@ Public Class LKAuditionViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         'referesh a modified item in the current Lookup list
         Dim LK = vmLK.Where(Function(c) c.ID = ID).FirstOrDefault
-        LK.LookupChanged("")
+        If Not LK Is Nothing Then LK.LookupChanged("")
     End Sub
 
     Public Sub New()
