@@ -191,17 +191,19 @@ Public MustInherit Class LKBaseViewModelCollection
 
                 ' The callback runs on a thread pool thread, so LKFilter, FilterChanged and
                 ' the change notifications are raised off the caller's thread.
-                FilterTimer = New System.Threading.Timer(Sub()
-                                                             ' The timer is created with a 250 ms period, so it
-                                                             ' is stopped first to make the callback run once
-                                                             ' rather than every 250 ms.
-                                                             Me.FilterTimer.Change(-1, -1)
+                Dim NewFilterTimer As System.Threading.Timer = Nothing
+                NewFilterTimer = New System.Threading.Timer(Sub()
+                                                             ' The timer is created to fire once; a callback from
+                                                             ' a timer that a later keystroke replaced does nothing.
+                                                             If NewFilterTimer IsNot Me.FilterTimer Then Return
                                                              LKFilter = value
                                                              ' Raised again even when LKFilter already held this
                                                              ' value, so the list is re-read after every pause in
                                                              ' typing.
                                                              RaisePropertyChanged("vmFilteredLK")
-                                                         End Sub, Nothing, 250, 250)
+                                                         End Sub, Nothing, System.Threading.Timeout.Infinite, System.Threading.Timeout.Infinite)
+                FilterTimer = NewFilterTimer
+                NewFilterTimer.Change(250, System.Threading.Timeout.Infinite)
 
 
             End If
@@ -325,13 +327,15 @@ Public MustInherit Class LKBaseViewModelCollection
         Select Case Param
             Case "DoubleClick"
                 Return
-            ' Both parameters flip both flags, each from what its getter reports. While the
-            ' area is hidden both read False, so both stored flags become True. Off is set
-            ' first, so ShowFilterChanged already sees the new Off value. Other parameters are
-            ' ignored.
-            Case "FilterOn", "FilterOff"
-                ShowAdditionalFilterOff = Not ShowAdditionalFilterOff
-                ShowAdditionalFilterOn = Not ShowAdditionalFilterOn
+            ' FilterOn switches the additional filters on, so the Off button shows and the On
+            ' button hides; FilterOff does the reverse. Off is set first, so ShowFilterChanged
+            ' already sees the new Off value. Other parameters are ignored.
+            Case "FilterOn"
+                ShowAdditionalFilterOff = True
+                ShowAdditionalFilterOn = False
+            Case "FilterOff"
+                ShowAdditionalFilterOff = False
+                ShowAdditionalFilterOn = True
         End Select
 
     End Sub
