@@ -680,8 +680,8 @@ Public Class LKBookerViewModel
             ' Reading this property starts the online account lookup in the background and returns
             ' at once. The first read gives Nothing, and the result arrives later through the
             ' setter's change notifications. A lookup is started only while ZendevioLoaded is
-            ' False and a contact ID is present.
-            If ZendevioContactID IsNot Nothing AndAlso ZendevioLoaded = False Then
+            ' False, the booker model is loaded and a contact ID is present.
+            If LKBookerModel IsNot Nothing AndAlso ZendevioContactID IsNot Nothing AndAlso ZendevioLoaded = False Then
                 Task.Run(Function() GetZendevioDetails())
             End If
             Return m_ZendevioContactModel
@@ -716,7 +716,7 @@ Public Class LKBookerViewModel
         Set(ByVal value As String)
             ' Writes through to the loaded account model and raises only the sign-in fields, not
             ' ZendevioContactModel.
-            If ChangePropertyValue(ZendevioContactModel.EmailSignIn, value) Then
+            If ZendevioContactModel IsNot Nothing AndAlso ChangePropertyValue(ZendevioContactModel.EmailSignIn, value) Then
                 RaisePropertyChanged("ZendevioSignIn")
                 RaisePropertyChanged("ZendevioSignIn_Visible")
             End If
@@ -750,7 +750,8 @@ Public Class LKBookerViewModel
         End Get
         Set(ByVal value As String)
             ' Writes through to the loaded account model. The getter adds the "@", so a value read
-            ' from ZendevioName carries that prefix.
+            ' from ZendevioName carries that prefix, and it is removed here before storing.
+            If value IsNot Nothing AndAlso value.StartsWith("@") Then value = value.Substring(1)
             If ChangePropertyValue(ZendevioContactModel.ZendevioName, value) Then
                 RaisePropertyChanged("ZendevioName")
                 RaisePropertyChanged("ZendevioName_Visible")
