@@ -15,17 +15,11 @@ Public Class LKBookerViewModelCollection
                 If vmLK Is Nothing Then
                     If Not LoadLargeTableLKRecords() Then
                         ' Fewer than three typed characters loads nothing.
-                        If LKFilter.Length >= 3 Then
+                        If LKFilter.Length >= 3 AndAlso m_LoadingFilter Is Nothing Then
                             ' Fire-and-forget load: this read still returns Nothing, and the later
                             ' change notification makes bindings read the property again once vmLK
                             ' is filled.
-                            Task.Run(Async Function()
-                                         ' Doubling single quotes keeps the typed text inside the
-                                         ' string literal; the pattern matches contact names that
-                                         ' start with the filter.
-                                         Await LoadLookupItemsAsync("ContactName like '" & LKFilter.Replace("'", "''") & "%'", False)
-                                         RaisePropertyChanged("vmFilteredLK")
-                                     End Function).ConfigureAwait(False)
+                            Dim _load As Task = LoadFilteredLookupAsync()
                         End If
                     End If
                     Return Nothing
@@ -48,6 +42,26 @@ Public Class LKBookerViewModelCollection
             End Try
         End Get
     End Property
+
+    Private m_LoadingFilter As String
+
+    Private Async Function LoadFilteredLookupAsync() As Task
+        m_LoadingFilter = LKFilter
+        ' The load yields first, so the read that started it returns before the list is
+        ' filled, and the change notice below comes after that read.
+        Await Task.Yield()
+        Try
+            ' Doubling single quotes keeps the typed text inside the
+            ' string literal; the pattern matches contact names that
+            ' start with the filter.
+            Await LoadLookupItemsAsync("ContactName like '" & m_LoadingFilter.Replace("'", "''") & "%'", False)
+        Finally
+            Dim _filter As String = m_LoadingFilter
+            m_LoadingFilter = Nothing
+            If _filter <> LKFilter Then vmLK = Nothing
+        End Try
+        RaisePropertyChanged("vmFilteredLK")
+    End Function
 
     Private m_vmLK As ObservableCollection(Of LKBookerViewModel)
     Public Property vmLK As ObservableCollection(Of LKBookerViewModel)
@@ -84,7 +98,9 @@ Public Class LKBookerViewModelCollection
 
 #Region "Lookup Functions"
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        If vmLK Is Nothing Then Return
+        Dim vmBooker As LKBookerViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        If vmBooker IsNot Nothing Then vmBooker.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
