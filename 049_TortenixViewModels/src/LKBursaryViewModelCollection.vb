@@ -40,9 +40,9 @@ Public Class LKBursaryViewModelCollection
                 If EnsembleViewModel.IncludeArchive Then
                     ' This is a case-insensitive prefix match on BursaryDsc. If LKFilter or a
                     ' BursaryDsc is Nothing, the call throws, and the Catch returns Nothing.
-                    Return vmLK.Where(Function(x) x.BursaryDsc.ToLower().StartsWith(LKFilter.ToLower())).Take(EnsembleViewModel.LookupTakeNo)
+                    Return vmLK.Where(Function(x) x.BursaryDsc.ToLower().StartsWith(LKFilter.ToLower())).Take(EnsembleViewModel.LookupTakeNo).ToList()
                 Else
-                    Return vmLK.Where(Function(x) x.BursaryDsc.ToLower().StartsWith(LKFilter.ToLower()) AndAlso (x.Archive = False)).Take(EnsembleViewModel.LookupTakeNo)
+                    Return vmLK.Where(Function(x) x.BursaryDsc.ToLower().StartsWith(LKFilter.ToLower()) AndAlso (x.Archive = False)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                 End If
 
 
@@ -89,7 +89,7 @@ Public Class LKBursaryViewModelCollection
         If Index = -1 Then
             ' Index -1 picks the first shown, non-archived item, even when archived items are
             ' included in the filtered list.
-            CurrentLKModel = Me.vmFilteredLK.Where(Function(x) (x.ShowItem = True) And (x.Archive = False)).FirstOrDefault
+            CurrentLKModel = Me.vmFilteredLK?.Where(Function(x) (x.ShowItem = True) And (x.Archive = False)).FirstOrDefault
         Else
             CurrentLKModel = Me.vmFilteredLK.ElementAtOrDefault(Index)
         End If
@@ -98,8 +98,9 @@ Public Class LKBursaryViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         ' The search uses the full vmLK, so items hidden by the current filter can still be
         ' refreshed.
+        If vmLK Is Nothing Then Return
         Dim item = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-        item.LookupChanged("")
+        If item IsNot Nothing Then item.LookupChanged("")
 
     End Sub
 #End Region
