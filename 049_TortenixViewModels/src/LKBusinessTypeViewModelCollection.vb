@@ -89,7 +89,7 @@ Public Class LKBusinessTypeViewModelCollection
         ' Searches the full list rather than the filtered view, so archived or filtered-out
         ' items can also be refreshed.
         Dim vmLookup As LKBusinessTypeViewModel = (From LK In vmLK Where LK.ID = ID).FirstOrDefault
-        vmLookup.LookupChanged("")
+        If Not vmLookup Is Nothing Then vmLookup.LookupChanged("")
     End Sub
 
 #End Region
