@@ -107,9 +107,9 @@ Partial Public Class DiaryViewModel
             If Bootstrapper.isDesignMode Then
                 Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                ' When no room is found, the Nothing from ?. becomes the default Guid value,
+                ' When no room is found, the Nothing from ?. gives the default Guid value,
                 ' because this property's type is not nullable.
-                Return VenueRoom_VenueRoomLK?.VenueID
+                Return If(VenueRoom_VenueRoomLK?.VenueID, Guid.Empty)
             End If
         End Get
     End Property
@@ -389,7 +389,7 @@ Partial Public Class DiaryViewModel
             Else
                 ' When no task result is found, the null-propagated Nothing becomes False. A
                 ' missing lookup cannot be told apart from a flag that is off.
-                Return TaskResult_TaskResultLK?.PayTeacher
+                Return If(TaskResult_TaskResultLK?.PayTeacher, False)
             End If
         End Get
     End Property
@@ -435,7 +435,7 @@ Partial Public Class DiaryViewModel
             If Bootstrapper.isDesignMode Then
                 Return Nothing
             Else
-                Return TaskResult_TaskResultLK?.ChargeCustomer
+                Return If(TaskResult_TaskResultLK?.ChargeCustomer, False)
             End If
         End Get
     End Property
@@ -480,7 +480,7 @@ Partial Public Class DiaryViewModel
                 Return Nothing
             Else
                 ' Like the other task result flags, a missing lookup reads as False.
-                Return TaskResult_TaskResultLK?.MakeupRequired
+                Return If(TaskResult_TaskResultLK?.MakeupRequired, False)
             End If
         End Get
     End Property
@@ -525,7 +525,7 @@ Partial Public Class DiaryViewModel
             Else
                 ' AcademicYear is a non-nullable Guid here, so a missing plan year turns into the
                 ' default Guid rather than Nothing.
-                Return Me.ActivityPlanYear_ActivityPlanYearLK?.AcademicYear
+                Return If(Me.ActivityPlanYear_ActivityPlanYearLK?.AcademicYear, Guid.Empty)
             End If
         End Get
 
@@ -683,7 +683,7 @@ Partial Public Class DiaryViewModel
                 ' under the list-mode zero rule.
                 Return 1
             Else
-                Return Me.ActivityPlanYear_ActivityPlanYearLK?.Discount
+                Return If(Me.ActivityPlanYear_ActivityPlanYearLK?.Discount, 0D)
             End If
         End Get
 

@@ -56,9 +56,9 @@ Partial Public Class DiaryViewModel
             ' The designer has no lookup to read, so a fixed value is shown.
             If Bootstrapper.isDesignMode Then Return False
 
-            ' When the task result lookup is missing, the null-conditional yields Nothing instead
+            ' When the task result lookup is missing, the null-conditional yields False instead
             ' of throwing.
-            Return TaskResult_TaskResultLK?.Archive
+            Return If(TaskResult_TaskResultLK?.Archive, False)
         End Get
     End Property
     Public ReadOnly Property TaskResult_Archive_Label As String
@@ -142,7 +142,7 @@ Partial Public Class DiaryViewModel
         Get
             If Bootstrapper.isDesignMode Then Return False
 
-            Return TaskResult_TaskResultLK?.AvailableOnline
+            Return If(TaskResult_TaskResultLK?.AvailableOnline, False)
         End Get
     End Property
     Public ReadOnly Property TaskResult_AvailableOnline_Label As String
@@ -339,7 +339,7 @@ Partial Public Class DiaryViewModel
         Get
             If Bootstrapper.isDesignMode Then Return False
 
-            Return RegisterKey_RegisterKeyLK?.Present
+            Return If(RegisterKey_RegisterKeyLK?.Present, False)
         End Get
     End Property
     Public ReadOnly Property RegisterKey_Present_Label As String
@@ -377,7 +377,7 @@ Partial Public Class DiaryViewModel
         Get
             If Bootstrapper.isDesignMode Then Return False
 
-            Return RegisterKey_RegisterKeyLK?.Chargeable
+            Return If(RegisterKey_RegisterKeyLK?.Chargeable, False)
         End Get
     End Property
     Public ReadOnly Property RegisterKey_Chargeable_Label As String
@@ -458,7 +458,7 @@ Partial Public Class DiaryViewModel
         Get
             If Bootstrapper.isDesignMode Then Return False
 
-            Return RegisterKey_RegisterKeyLK?.Archive
+            Return If(RegisterKey_RegisterKeyLK?.Archive, False)
         End Get
     End Property
     Public ReadOnly Property RegisterKey_Archive_Label As String
