@@ -79,26 +79,27 @@ Partial Public Class DatabaseManagerViewModel
             Return ServerReplyContext
         End If
 
-        Dim UserGroupRightProxy As New UserGroupRightProxy
-        For Each UserRight As UserRightModel In UserRights
-            If UserRight.UserGroup = AdministratorGroup Then
-                MenuManager.UserIsAnAdministrator = True
-                Exit For
-            End If
-            Dim GroupRights = Await UserGroupRightProxy.UserGroupRightLookupByUserGroupAsync(UserRight.UserGroup, False)
-            If Not GroupRights.Success Then
-                ServerReplyContext = GroupRights
-                Continue For
-            End If
-            For Each GroupRight As LKUserGroupRightModel In GroupRights.ModelList
-                Dim NewRight As Integer = If(GroupRight.WriteAccess, 2, 0) + If(GroupRight.ReadAccess OrElse GroupRight.ExecuteAccess, 1, 0)
-                If Not MenuManager.UserFunctionRights.ContainsKey(GroupRight.FunctionKey) Then
-                    MenuManager.UserFunctionRights.Add(GroupRight.FunctionKey, NewRight)
-                ElseIf CInt(MenuManager.UserFunctionRights(GroupRight.FunctionKey)) < NewRight Then
-                    MenuManager.UserFunctionRights(GroupRight.FunctionKey) = NewRight
+        Using UserGroupRightProxy As New UserGroupRightProxy
+            For Each UserRight As UserRightModel In UserRights
+                If UserRight.UserGroup = AdministratorGroup Then
+                    MenuManager.UserIsAnAdministrator = True
+                    Exit For
                 End If
+                Dim GroupRights = Await UserGroupRightProxy.UserGroupRightLookupByUserGroupAsync(UserRight.UserGroup, False)
+                If Not GroupRights.Success Then
+                    ServerReplyContext = GroupRights
+                    Continue For
+                End If
+                For Each GroupRight As LKUserGroupRightModel In GroupRights.ModelList
+                    Dim NewRight As Integer = If(GroupRight.WriteAccess, 2, 0) + If(GroupRight.ReadAccess OrElse GroupRight.ExecuteAccess, 1, 0)
+                    If Not MenuManager.UserFunctionRights.ContainsKey(GroupRight.FunctionKey) Then
+                        MenuManager.UserFunctionRights.Add(GroupRight.FunctionKey, NewRight)
+                    ElseIf CInt(MenuManager.UserFunctionRights(GroupRight.FunctionKey)) < NewRight Then
+                        MenuManager.UserFunctionRights(GroupRight.FunctionKey) = NewRight
+                    End If
+                Next
             Next
-        Next
+        End Using
         Return ServerReplyContext
     End Function
 
