@@ -62,8 +62,8 @@ Partial Public Class DatabaseManagerViewModel
     End Property
 
     ''' <summary>
-    ''' The string is converted to a DateTime when the instance is created, so LastSyncDateTime
-    ''' is never left at DateTime.MinValue.
+    ''' It starts at 1 January 2000 when the instance is created, so LastSyncDateTime is never
+    ''' left at DateTime.MinValue.
     ''' </summary>
     Private m_LastSyncDateTime As DateTime = New DateTime(2000, 1, 1)
 
