@@ -216,6 +216,7 @@ Partial Public Class EventDelegateViewModel
             Else
                 ' The list is scanned only when the cache is empty or holds a different VAT code.
                 If m_VATCode_VATCodeLK Is Nothing OrElse m_VATCode_VATCodeLK.ID <> VATCode Then
+                    m_VATCode_VATCodeLK = Nothing
 
                     ' Check if Parent Collection is Attached
                     If ParentCollection IsNot Nothing Then
