@@ -312,6 +312,7 @@ Partial Public Class EventViewModel
                 Else
                     ' Rescan only when the cache is empty or its ID differs from ActivityLevel.
                     If m_ActivityLevel_ActivityLevelLK Is Nothing OrElse m_ActivityLevel_ActivityLevelLK.ID <> ActivityLevel Then
+                        m_ActivityLevel_ActivityLevelLK = Nothing
                         For Each _ActivityLevelLK As LKActivityLevelViewModel In ActivityLevelLK
                             Dim lActivityLevelLK = DirectCast(_ActivityLevelLK, LKActivityLevelViewModel)
                             If lActivityLevelLK.ID = ActivityLevel Then
@@ -457,6 +458,7 @@ Partial Public Class EventViewModel
                 Return Nothing
             Else
                 If m_ServiceType_ServiceTypeLK Is Nothing OrElse m_ServiceType_ServiceTypeLK.ID <> ServiceType Then
+                    m_ServiceType_ServiceTypeLK = Nothing
                     For Each _ServiceTypeLK As LKServiceTypeViewModel In ServiceTypeLK
                         Dim lServiceTypeLK = DirectCast(_ServiceTypeLK, LKServiceTypeViewModel)
                         If lServiceTypeLK.ID = ServiceType Then

@@ -44,6 +44,7 @@ Partial Public Class EventViewModel
                 ' the list is scanned again: with cached ID 5 and key 7, the cache is replaced by
                 ' the item with ID 7. If IDs repeat in the list, the first match wins.
                 If m_AdditionalInformationForm_TortenixFormLK Is Nothing OrElse m_AdditionalInformationForm_TortenixFormLK.ID <> AdditionalInformationForm Then
+                    m_AdditionalInformationForm_TortenixFormLK = Nothing
                     For Each oitem In TortenixFormLK
                         If oitem.ID = AdditionalInformationForm Then
                             m_AdditionalInformationForm_TortenixFormLK = oitem
@@ -203,6 +204,7 @@ Partial Public Class EventViewModel
             ' Same cache rule as the form lookup: rescan only when the cached ID no longer equals
             ' LedgerCode.
             If m_LedgerCode_LedgerCodeLK Is Nothing OrElse m_LedgerCode_LedgerCodeLK.ID <> LedgerCode Then
+                m_LedgerCode_LedgerCodeLK = Nothing
                 For Each oitem In LedgerCodeLK
                     If oitem.ID = LedgerCode Then
                         m_LedgerCode_LedgerCodeLK = oitem
@@ -347,6 +349,7 @@ Partial Public Class EventViewModel
                 ' The list is rescanned only when the cached reason's ID no longer equals
                 ' ActivityCancelReason.
                 If m_ActivityCancelReason_ActivityCancelReasonLK Is Nothing OrElse m_ActivityCancelReason_ActivityCancelReasonLK.ID <> ActivityCancelReason Then
+                    m_ActivityCancelReason_ActivityCancelReasonLK = Nothing
                     For Each oitem In ActivityCancelReasonLK
                         If oitem.ID = ActivityCancelReason Then
                             m_ActivityCancelReason_ActivityCancelReasonLK = oitem
@@ -453,6 +456,7 @@ Partial Public Class EventViewModel
                 If UserLK Is Nothing Then Return Nothing
                 ' The list is rescanned only when the cached user's ID no longer equals CreatedBy.
                 If m_CreatedBy_UserLK Is Nothing OrElse m_CreatedBy_UserLK.ID <> CreatedBy Then
+                    m_CreatedBy_UserLK = Nothing
                     For Each oitem In UserLK
                         If oitem.ID = CreatedBy Then
                             m_CreatedBy_UserLK = oitem
