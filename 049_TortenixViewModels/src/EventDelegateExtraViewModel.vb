@@ -3430,6 +3430,7 @@ Partial Public Class EventDelegateExtraViewModel
 			' The search runs only when the cache is empty or holds another code; VATCode has a
 			' value here because of the first check.
 			If m_VATCode_VATCodeLK Is Nothing OrElse m_VATCode_VATCodeLK.ID <> VATCode Then
+				m_VATCode_VATCodeLK = Nothing
 				If Me.ParentCollection IsNot Nothing Then
 					' Linear search: the first entry whose ID matches is cached.
 					For Each item In Me.ParentCollection.VATCodeLK
