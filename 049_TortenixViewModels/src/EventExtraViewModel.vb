@@ -971,6 +971,7 @@ Partial Public Class EventExtraViewModel
       End If
 
       If m_EventID_EventLK Is Nothing OrElse m_EventID_EventLK.ID <> EventID Then  'check if we already have this value
+        m_EventID_EventLK = Nothing
         If ParentCollection IsNot Nothing Then
           For Each item In ParentCollection.EventLK
             If item.ID = EventID Then
@@ -2894,6 +2895,7 @@ Partial Public Class EventExtraViewModel
       End If
 
       If m_LedgerCode_LedgerCodeLK Is Nothing OrElse m_LedgerCode_LedgerCodeLK.ID <> LedgerCode Then  'check if we already have this value
+        m_LedgerCode_LedgerCodeLK = Nothing
         If ParentCollection IsNot Nothing Then
           For Each item In ParentCollection.LedgerCodeLK
             If item.ID = LedgerCode Then
@@ -3083,6 +3085,7 @@ Partial Public Class EventExtraViewModel
         End If
 
         If m_VATCode_VATCodeLK Is Nothing OrElse m_VATCode_VATCodeLK.ID <> VATCode Then  'check if we already have this value
+          m_VATCode_VATCodeLK = Nothing
           If ParentCollection IsNot Nothing Then
             For Each item In ParentCollection.VATCodeLK
               If item.ID = VATCode Then
