@@ -82,7 +82,7 @@ Partial Public Class EventPaymentViewModel
   Public ReadOnly Property EventDelegate_EventID As Guid
     Get
       If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Return EventDelegate_EventDelegateLK?.EventID
+      Return If(EventDelegate_EventDelegateLK?.EventID, Guid.Empty)
     End Get
   End Property
 
@@ -130,7 +130,7 @@ Partial Public Class EventPaymentViewModel
   Public ReadOnly Property EventDelegate_PupilID As Guid
     Get
       If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Return EventDelegate_EventDelegateLK?.PupilID
+      Return If(EventDelegate_EventDelegateLK?.PupilID, Guid.Empty)
     End Get
   End Property
 
@@ -166,7 +166,7 @@ Partial Public Class EventPaymentViewModel
   Public ReadOnly Property EventDelegate_Debtor As Guid
     Get
       If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Return EventDelegate_EventDelegateLK?.Debtor
+      Return If(EventDelegate_EventDelegateLK?.Debtor, Guid.Empty)
     End Get
   End Property
 
@@ -202,7 +202,7 @@ Partial Public Class EventPaymentViewModel
   Public ReadOnly Property EventDelegate_Booker As Guid
     Get
       If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Return EventDelegate_EventDelegateLK?.Booker
+      Return If(EventDelegate_EventDelegateLK?.Booker, Guid.Empty)
     End Get
   End Property
 

@@ -326,7 +326,7 @@ Partial Public Class EventPaymentViewModel
     Public ReadOnly Property EventDelegate_ServiceType As Guid
         Get
             If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return EventDelegate_EventDelegateLK?.ServiceType
+            Return If(EventDelegate_EventDelegateLK?.ServiceType, Guid.Empty)
         End Get
     End Property
     Public ReadOnly Property EventDelegate_ServiceType_Label As String
@@ -450,7 +450,7 @@ Partial Public Class EventPaymentViewModel
     Public ReadOnly Property EventDelegate_BlockAllCommunication As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
-            Return EventDelegate_EventDelegateLK?.BlockAllCommunication
+            Return If(EventDelegate_EventDelegateLK?.BlockAllCommunication, False)
         End Get
     End Property
     Public ReadOnly Property EventDelegate_BlockAllCommunication_Label As String
@@ -654,7 +654,7 @@ Partial Public Class EventPaymentViewModel
         Get
             ' The all-zero Guid is only a design-time sample.
             If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return CardTransaction_CardTransactionLK?.Debtor
+            Return If(CardTransaction_CardTransactionLK?.Debtor, Guid.Empty)
         End Get
     End Property
     Public ReadOnly Property CardTransaction_Debtor_Label As String
@@ -695,7 +695,7 @@ Partial Public Class EventPaymentViewModel
             ' This is the same implicit string-to-date conversion as the other date samples,
             ' and it likewise needs Option Strict Off.
             If Bootstrapper.isDesignMode Then Return "01-Jan-2000"
-            Return CardTransaction_CardTransactionLK?.TransDate
+            Return If(CardTransaction_CardTransactionLK?.TransDate, Date.MinValue)
         End Get
     End Property
     Public ReadOnly Property CardTransaction_TransDate_Formatted As String
@@ -749,7 +749,7 @@ Partial Public Class EventPaymentViewModel
     Public ReadOnly Property CardTransaction_TransValue As Decimal
         Get
             If Bootstrapper.isDesignMode Then Return 1
-            Return CardTransaction_CardTransactionLK?.TransValue
+            Return If(CardTransaction_CardTransactionLK?.TransValue, 0)
         End Get
     End Property
     Public ReadOnly Property CardTransaction_TransValue_Formatted As String
@@ -803,7 +803,7 @@ Partial Public Class EventPaymentViewModel
     Public ReadOnly Property CardTransaction_InvoiceTransID As Guid
         Get
             If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return CardTransaction_CardTransactionLK?.InvoiceTransID
+            Return If(CardTransaction_CardTransactionLK?.InvoiceTransID, Guid.Empty)
         End Get
     End Property
     Public ReadOnly Property CardTransaction_InvoiceTransID_Label As String
