@@ -56,7 +56,7 @@ Partial Public Class EventDelegateViewModel
       If Bootstrapper.isDesignMode Then
         Return Guid.Parse("00000000-0000-0000-0000-000000000000")
       Else
-        Return EventID_EventLK?.CentreID
+        Return If(EventID_EventLK?.CentreID, Guid.Empty)
       End If
     End Get
   End Property
@@ -181,7 +181,7 @@ Partial Public Class EventDelegateViewModel
       If Bootstrapper.isDesignMode Then
         Return CDate("01-Jan-2000")
       Else
-        Return EventID_EventLK?.StartDate
+        Return If(EventID_EventLK?.StartDate, DateTime.MinValue)
       End If
     End Get
   End Property
@@ -235,7 +235,7 @@ Partial Public Class EventDelegateViewModel
       If Bootstrapper.isDesignMode Then
         Return CDate("01-Jan-2000")
       Else
-        Return EventID_EventLK?.EndDate
+        Return If(EventID_EventLK?.EndDate, DateTime.MinValue)
       End If
     End Get
   End Property
@@ -660,7 +660,7 @@ Partial Public Class EventDelegateViewModel
         ' The Byte type limits ages to 0 through 255.
         Return 1
       Else
-        Return EventID_EventLK?.AgeFrom
+        Return If(EventID_EventLK?.AgeFrom, 0)
       End If
     End Get
   End Property
@@ -699,7 +699,7 @@ Partial Public Class EventDelegateViewModel
       If Bootstrapper.isDesignMode Then
         Return 1
       Else
-        Return EventID_EventLK?.AgeTo
+        Return If(EventID_EventLK?.AgeTo, 0)
       End If
     End Get
   End Property
@@ -738,7 +738,7 @@ Partial Public Class EventDelegateViewModel
       If Bootstrapper.isDesignMode Then
         Return Guid.Parse("00000000-0000-0000-0000-000000000000")
       Else
-        Return EventID_EventLK?.ServiceType
+        Return If(EventID_EventLK?.ServiceType, Guid.Empty)
       End If
     End Get
   End Property
@@ -779,7 +779,7 @@ Partial Public Class EventDelegateViewModel
         ' test.
         Return 1
       Else
-        Return EventID_EventLK?.Cost
+        Return If(EventID_EventLK?.Cost, 0)
       End If
     End Get
   End Property
@@ -833,7 +833,7 @@ Partial Public Class EventDelegateViewModel
       If Bootstrapper.isDesignMode Then
         Return 1
       Else
-        Return EventID_EventLK?.Deposit
+        Return If(EventID_EventLK?.Deposit, 0)
       End If
     End Get
   End Property
@@ -884,7 +884,7 @@ Partial Public Class EventDelegateViewModel
       If Bootstrapper.isDesignMode Then
         Return 1
       Else
-        Return EventID_EventLK?.LeadDelegateCost
+        Return If(EventID_EventLK?.LeadDelegateCost, 0)
       End If
     End Get
   End Property
