@@ -26,7 +26,7 @@ Partial Public Class EventDelegateViewModelCollection
 
         For Each eventSyncDelegateViewModel As EventDelegateViewModel In Me.vmList.Cast(Of EventDelegateViewModel).Where(Function(vm) vm.LKEventDelegateViewModel IsNot Nothing AndAlso vm.LKEventDelegateViewModel.ModifyProperties)
 
-            If eventSyncDelegateViewModel.LKEventDelegateViewModel IsNot Nothing AndAlso eventSyncDelegateViewModel.LKEventDelegateViewModel.ModifyProperties Then
+            If eventSyncDelegateViewModel.LKEventDelegateViewModel IsNot Nothing AndAlso eventSyncDelegateViewModel.LKEventDelegateViewModel.ModifyProperties AndAlso Not eventSyncDelegateViewModel.ItemModelBase.IsDeleted Then
 
                 Dim syncEventDelegate = New syncEventDelegateModel()
                 With syncEventDelegate
