@@ -309,8 +309,9 @@ Partial Public Class ExamSessionApplicantViewModel
                 Else
 
                     ' The cached item is reused only while its ID still equals Bursary1. If no
-                    ' item in the list matches, the loop leaves the cache as it was.
+                    ' item in the list matches, the cache is left empty and Nothing is returned.
                     If m_Bursary1_BursaryLK Is Nothing OrElse m_Bursary1_BursaryLK.ID <> Bursary1 Then
+                        m_Bursary1_BursaryLK = Nothing
                         If Me.ParentCollection IsNot Nothing Then
                             For Each s In Me.ParentCollection.BursaryLK
                                 If s.ID = Bursary1 Then
@@ -471,6 +472,7 @@ Partial Public Class ExamSessionApplicantViewModel
                 Else
 
                     If m_Bursary2_BursaryLK Is Nothing OrElse m_Bursary2_BursaryLK.ID <> Bursary2 Then
+                        m_Bursary2_BursaryLK = Nothing
                         If Me.ParentCollection IsNot Nothing Then
                             For Each s In Me.ParentCollection.BursaryLK
                                 If s.ID = Bursary2 Then
@@ -616,8 +618,9 @@ Partial Public Class ExamSessionApplicantViewModel
             Else
 
                 ' The cached VAT item is reused while its ID equals VATCode. If nothing in the
-                ' list matches, the previous item is kept.
+                ' list matches, the cache is left empty and Nothing is returned.
                 If m_VATCode_VATCodeLK Is Nothing OrElse m_VATCode_VATCodeLK.ID <> VATCode Then
+                    m_VATCode_VATCodeLK = Nothing
                     If Me.ParentCollection IsNot Nothing Then
                         ' The first matching item in list order is taken. Duplicate IDs after it
                         ' are never reached.

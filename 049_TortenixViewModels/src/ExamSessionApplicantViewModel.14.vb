@@ -196,6 +196,7 @@ Partial Public Class ExamSessionApplicantViewModel
           ' that ID changes.
           If .m_AdditionalInformationForm_TortenixFormLK Is Nothing OrElse
              .m_AdditionalInformationForm_TortenixFormLK.ID <> .AdditionalInformationForm Then
+            .m_AdditionalInformationForm_TortenixFormLK = Nothing
             If .ParentCollection IsNot Nothing Then
               For Each pLK As LKTortenixFormViewModel In .ParentCollection.TortenixFormLK
                 If pLK.ID = .AdditionalInformationForm Then
@@ -385,6 +386,7 @@ Partial Public Class ExamSessionApplicantViewModel
           ' changes.
           If .m_LeaveReason_LeaveReasonLK Is Nothing OrElse
              .m_LeaveReason_LeaveReasonLK.ID <> .LeaveReason Then
+            .m_LeaveReason_LeaveReasonLK = Nothing
             If .ParentCollection IsNot Nothing Then
               For Each pLK As LKLeaveReasonViewModel In .ParentCollection.LeaveReasonLK
                 If pLK.ID = .LeaveReason Then
@@ -533,6 +535,7 @@ Partial Public Class ExamSessionApplicantViewModel
           ' changes.
           If .m_ExamCentre_ExamBoardCentreLK Is Nothing OrElse
              .m_ExamCentre_ExamBoardCentreLK.ID <> .ExamCentre Then
+            .m_ExamCentre_ExamBoardCentreLK = Nothing
             If .ParentCollection IsNot Nothing Then
               For Each pLK As LKExamBoardCentreViewModel In .ParentCollection.ExamBoardCentreLK
                 If pLK.ID = .ExamCentre Then
