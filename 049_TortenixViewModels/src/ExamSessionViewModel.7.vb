@@ -24,6 +24,7 @@ Partial Public Class ExamSessionViewModel
         ' The cached item is reused while its ID still matches the stored key. Otherwise the
         ' lookup list is scanned in order and the first item with that ID is cached.
         If m_LedgerCode_LedgerCodeLK Is Nothing OrElse m_LedgerCode_LedgerCodeLK.ID <> LedgerCode Then
+          m_LedgerCode_LedgerCodeLK = Nothing
           For Each lookupItem As LKLedgerCodeViewModel In LedgerCodeLK
             If lookupItem.ID = LedgerCode Then
               m_LedgerCode_LedgerCodeLK = lookupItem
@@ -200,6 +201,7 @@ Partial Public Class ExamSessionViewModel
         Return Nothing
       Else
         If m_ExamBoard_ExamBoardLK Is Nothing OrElse m_ExamBoard_ExamBoardLK.ID <> ExamBoard Then
+          m_ExamBoard_ExamBoardLK = Nothing
           For Each lookupItem As LKExamBoardViewModel In ExamBoardLK
             If lookupItem.ID = ExamBoard Then
               m_ExamBoard_ExamBoardLK = lookupItem
@@ -323,6 +325,7 @@ Partial Public Class ExamSessionViewModel
         Return Nothing
       Else
         If m_VATCode_VATCodeLK Is Nothing OrElse m_VATCode_VATCodeLK.ID <> VATCode Then
+          m_VATCode_VATCodeLK = Nothing
           For Each lookupItem As LKVATCodeViewModel In VATCodeLK
             If lookupItem.ID = VATCode Then
               m_VATCode_VATCodeLK = lookupItem
@@ -496,6 +499,7 @@ Partial Public Class ExamSessionViewModel
           Return Nothing
         Else
           If m_AdditionalInformationForm_TortenixFormLK Is Nothing OrElse m_AdditionalInformationForm_TortenixFormLK.ID <> AdditionalInformationForm Then
+            m_AdditionalInformationForm_TortenixFormLK = Nothing
             For Each lookupItem As LKTortenixFormViewModel In TortenixFormLK
               If lookupItem.ID = AdditionalInformationForm Then
                 m_AdditionalInformationForm_TortenixFormLK = lookupItem
