@@ -498,7 +498,7 @@ Partial Public Class ExamSessionApplicantViewModel
 				If Bootstrapper.isDesignMode Then Return 1
 				' The property is a non-nullable Decimal, so a missing lookup record comes back as
 				' 0 rather than Nothing.
-				Return DiscountCodeID_DiscountCodeLK?.DiscountCodeValue
+				Return If(DiscountCodeID_DiscountCodeLK?.DiscountCodeValue, 0D)
 			End Get
 		End Property
 
@@ -552,7 +552,7 @@ Partial Public Class ExamSessionApplicantViewModel
 				If Bootstrapper.isDesignMode Then Return 1
 				' Returns 0 when there is no lookup record, because the Integer result cannot hold
 				' Nothing.
-				Return DiscountCodeID_DiscountCodeLK?.NoOfUses
+				Return If(DiscountCodeID_DiscountCodeLK?.NoOfUses, 0)
 			End Get
 		End Property
 
@@ -592,7 +592,7 @@ Partial Public Class ExamSessionApplicantViewModel
 	Public ReadOnly Property DiscountCodeID_NoUsed() As Integer
 			Get
 				If Bootstrapper.isDesignMode Then Return 1
-				Return DiscountCodeID_DiscountCodeLK?.NoUsed
+				Return If(DiscountCodeID_DiscountCodeLK?.NoUsed, 0)
 			End Get
 		End Property
 

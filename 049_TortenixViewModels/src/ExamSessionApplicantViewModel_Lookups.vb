@@ -230,7 +230,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property ExamSession_LedgerCode As Guid
         Get
             If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return ExamSession_ExamSessionLK?.LedgerCode
+            Return If(ExamSession_ExamSessionLK?.LedgerCode, Guid.Empty)
         End Get
     End Property
 
@@ -337,7 +337,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property ExamSession_ExamBoard As Guid
         Get
             If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return ExamSession_ExamSessionLK?.ExamBoard
+            Return If(ExamSession_ExamSessionLK?.ExamBoard, Guid.Empty)
         End Get
     End Property
 
@@ -373,7 +373,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property ExamSession_VATCode As Guid
         Get
             If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return ExamSession_ExamSessionLK?.VATCode
+            Return If(ExamSession_ExamSessionLK?.VATCode, Guid.Empty)
         End Get
     End Property
 
@@ -447,7 +447,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property ExamSession_OpenDate As Date
         Get
             If Bootstrapper.isDesignMode Then Return CDate("01-Jan-2000")
-            Return ExamSession_ExamSessionLK?.OpenDate
+            Return If(ExamSession_ExamSessionLK?.OpenDate, Date.MinValue)
         End Get
     End Property
 
@@ -501,7 +501,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property ExamSession_CloseDate As Date
         Get
             If Bootstrapper.isDesignMode Then Return CDate("01-Jan-2000")
-            Return ExamSession_ExamSessionLK?.CloseDate
+            Return If(ExamSession_ExamSessionLK?.CloseDate, Date.MinValue)
         End Get
     End Property
 
@@ -550,7 +550,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property ExamSession_RequestSubject As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
-            Return ExamSession_ExamSessionLK?.RequestSubject
+            Return If(ExamSession_ExamSessionLK?.RequestSubject, False)
         End Get
     End Property
 
@@ -588,7 +588,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property ExamSession_RequestGrade As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
-            Return ExamSession_ExamSessionLK?.RequestGrade
+            Return If(ExamSession_ExamSessionLK?.RequestGrade, False)
         End Get
     End Property
 
@@ -623,7 +623,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property ExamSession_RequestTimeSlot As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
-            Return ExamSession_ExamSessionLK?.RequestTimeSlot
+            Return If(ExamSession_ExamSessionLK?.RequestTimeSlot, False)
         End Get
     End Property
 
@@ -659,7 +659,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property ExamSession_RequestUnavailableDates As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
-            Return ExamSession_ExamSessionLK?.RequestUnavailableDates
+            Return If(ExamSession_ExamSessionLK?.RequestUnavailableDates, False)
         End Get
     End Property
 
@@ -694,7 +694,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property ExamSession_RequestTeacherPermission As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
-            Return ExamSession_ExamSessionLK?.RequestTeacherPermission
+            Return If(ExamSession_ExamSessionLK?.RequestTeacherPermission, False)
         End Get
     End Property
 
@@ -730,7 +730,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property ExamSession_RequestPrerequisite As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
-            Return ExamSession_ExamSessionLK?.RequestPrerequisite
+            Return If(ExamSession_ExamSessionLK?.RequestPrerequisite, False)
         End Get
     End Property
 
@@ -805,7 +805,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property ExamSession_RequestPrerequisiteDate As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
-            Return ExamSession_ExamSessionLK?.RequestPrerequisiteDate
+            Return If(ExamSession_ExamSessionLK?.RequestPrerequisiteDate, False)
         End Get
     End Property
 
@@ -840,7 +840,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property ExamSession_ImageExists As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
-            Return ExamSession_ExamSessionLK?.ImageExists
+            Return If(ExamSession_ExamSessionLK?.ImageExists, False)
         End Get
     End Property
 
