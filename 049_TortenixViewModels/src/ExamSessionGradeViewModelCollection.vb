@@ -269,10 +269,9 @@ Public Class ExamSessionGradeViewModelCollection
 
         'Add the modified entries
         For Each Grade As ExamSessionGradeViewModel In Me.vmList.Where(Function(x) Not x.ItemModelBase Is Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
-            ' Only grades whose lookup has ModifyProperties set go to the sync list. These are
-            ' synced even when also marked deleted, because the delete branch is only reached
-            ' otherwise.
-            If Not Grade.LKExamSessionGradeViewModel Is Nothing AndAlso Grade.LKExamSessionGradeViewModel.ModifyProperties Then
+            ' Only grades whose lookup has ModifyProperties set, and that are not marked deleted,
+            ' go to the sync list. Deleted grades reach the delete branch.
+            If Not Grade.ItemModelBase.IsDeleted AndAlso Not Grade.LKExamSessionGradeViewModel Is Nothing AndAlso Grade.LKExamSessionGradeViewModel.ModifyProperties Then
                 'Add the grade into the collection for saving
                 Dim SyncItem As New syncExamSessionGradeModel
                 With SyncItem
