@@ -93,10 +93,9 @@ Partial Public Class ExamSessionApplicantViewModelCollection
   End Function
 
   Public Overrides Sub RefreshModifiedItem(ByVal ID As System.Guid)
-    ' FirstOrDefault returns Nothing when no item has this ID, and the call then throws
-    ' NullReferenceException. Callers must pass an ID that is present in vmList.
+    ' An ID that no item in vmList has refreshes nothing.
     vmList.Where(Function(x) x.ID = ID) _
-          .FirstOrDefault.RaisePropertyChanged("")
+          .FirstOrDefault?.RaisePropertyChanged("")
   End Sub
 
   Public Sub IncrementUpdateStages()
