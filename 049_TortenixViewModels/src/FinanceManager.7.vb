@@ -130,7 +130,7 @@ Partial Public Class FinanceManager
                         .TransTypeAbbr = "ADJ"
                         .TransValue = InvLineVM.TransValue
                         .CreatedBy = EnsembleViewModel.CurrentUser.ContactModel.ContactID
-                        .CreatedByName = EnsembleViewModel.CurrentUser.ContactModel.FirstName & " " & EnsembleViewModel.CurrentUser.ContactModel.FirstName
+                        .CreatedByName = EnsembleViewModel.CurrentUser.ContactModel.FirstName & " " & EnsembleViewModel.CurrentUser.ContactModel.LastName
                         .Narrative1 = InvLineVM.Narrative
                         .TransType = TransTypeEnum.DebtorLedgerAdjustment
                         .TransID = InvLineVM.TransID

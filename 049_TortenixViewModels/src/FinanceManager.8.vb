@@ -149,7 +149,7 @@ Partial Public Class FinanceManager
               ' -50, while PaidValue on the invoice row rises by 50.
               .TransValue = -NewDLReceiptViewModel.TransValue
               .CreatedBy = EnsembleViewModel.CurrentUser.ContactModel.ContactID
-              .CreatedByName = EnsembleViewModel.CurrentUser.ContactModel.FirstName & " " & EnsembleViewModel.CurrentUser.ContactModel.FirstName
+              .CreatedByName = EnsembleViewModel.CurrentUser.ContactModel.FirstName & " " & EnsembleViewModel.CurrentUser.ContactModel.LastName
               .TransType = TransTypeEnum.Payment
               ' The ledger row reuses the receipt's new TransID, which ties the two records
               ' together.

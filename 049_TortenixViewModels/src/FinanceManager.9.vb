@@ -62,7 +62,7 @@ Partial Public Class FinanceManager
             .TransTypeAbbr = "RFD"
             .TransValue = 0.00  ' this will be some other transaction which updates the Debtor Account balance
             .CreatedBy = EnsembleViewModel.CurrentUser.ContactModel.ContactID
-            .CreatedByName = String.Concat(EnsembleViewModel.CurrentUser.ContactModel.FirstName, " ", EnsembleViewModel.CurrentUser.ContactModel.FirstName)
+            .CreatedByName = String.Concat(EnsembleViewModel.CurrentUser.ContactModel.FirstName, " ", EnsembleViewModel.CurrentUser.ContactModel.LastName)
             .Narrative1 = DLRefundViewModel.Narrative
             .TransType = 560
             .TransID = DLRefundViewModel.TransID
@@ -169,7 +169,7 @@ Partial Public Class FinanceManager
           ' listed as -50.
           .TransValue = -DLReceiptViewModel.TransValue
           .CreatedBy = EnsembleViewModel.CurrentUser.ContactModel.ContactID
-          .CreatedByName = String.Concat(EnsembleViewModel.CurrentUser.ContactModel.FirstName, " ", EnsembleViewModel.CurrentUser.ContactModel.FirstName)
+          .CreatedByName = String.Concat(EnsembleViewModel.CurrentUser.ContactModel.FirstName, " ", EnsembleViewModel.CurrentUser.ContactModel.LastName)
           .Narrative1 = DLReceiptViewModel.Narrative
           .TransType = 520
           .TransID = DLReceiptViewModel.TransID
