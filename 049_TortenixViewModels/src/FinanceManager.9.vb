@@ -141,14 +141,14 @@ Partial Public Class FinanceManager
         Dim ServerReplyContext2 = Await LoadCardSchedule(PostTransactionViewModel.DLInvoiceViewModel)
         If ServerReplyContext2.Success = False Then Return ServerReplyContext2
 
-        ' Runs before PaidValue is increased below, so the total passed is TransValue plus
-        ' PaidValue before this receipt. A returned receipt of 50 changes the schedule by -50,
+        ' Runs before PaidValue is changed below, so the outstanding value passed is TransValue
+        ' less PaidValue before this receipt. A returned receipt of 50 changes the schedule by -50,
         ' allocated from the start of the list.
         ServerReplyContext2 = Await ChangePaymentScheduleAsync(
                                  PostTransactionViewModel.PupilActivityViewModel,
                                  PostTransactionViewModel.DLInvoiceViewModel.CardScheduleViewModelCollection.CurrentListViewModel,
                                  -tr.TransValue.Value,
-                                 PostTransactionViewModel.DLInvoiceViewModel.TransValue + PostTransactionViewModel.DLInvoiceViewModel.PaidValue,
+                                 PostTransactionViewModel.DLInvoiceViewModel.TransValue - PostTransactionViewModel.DLInvoiceViewModel.PaidValue,
                                  FinanceManager.CardScheduleAllocationEnum.AllocateFromStartOfList,
                                  PostTransactionViewModel.PupilActivityViewModel.ActivityDebtor_Email,
                                  PostTransactionViewModel.DebtorEmailName)
@@ -293,7 +293,7 @@ Partial Public Class FinanceManager
                               PupilActivityViewModel,
                               DLInvoiceViewModel.CardScheduleViewModelCollection.CurrentListViewModel,
                              -TransValue,
-                              DLInvoiceViewModel.TransValue + DLInvoiceViewModel.PaidValue,
+                              DLInvoiceViewModel.TransValue - DLInvoiceViewModel.PaidValue,
                               FinanceManager.CardScheduleAllocationEnum.AllocateAcrossList,
                               DLInvoiceViewModel.Debtor_Email,
                               DLInvoiceViewModel.Debtor_DisplayName)
