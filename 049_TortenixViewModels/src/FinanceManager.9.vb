@@ -152,6 +152,10 @@ Partial Public Class FinanceManager
                                  FinanceManager.CardScheduleAllocationEnum.AllocateFromStartOfList,
                                  PostTransactionViewModel.PupilActivityViewModel.ActivityDebtor_Email,
                                  PostTransactionViewModel.DebtorEmailName)
+        If ServerReplyContext2.Success = False Then
+          BaseViewModel.DisplayErrorMessage("Card Schedule Update post Returned Receipt", ServerReplyContext2.ErrorContext)
+          Return ServerReplyContext2
+        End If
       End If
       '
       ' re-load associated transactions
