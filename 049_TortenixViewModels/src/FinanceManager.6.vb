@@ -52,13 +52,17 @@ Partial Public Class FinanceManager
                                                    PostTransactionViewModel.ParentContainerViewModel.DisplayPanelCollectionViewModel.DisplayPanels.Remove(lvDisplayPanel)
                                                End Sub
         ' The panel is removed only on success. After a failure it stays open for another
-        ' attempt, and WithdrawalDelegateAsync has already shown the error.
+        ' attempt, and WithdrawalDelegateAsync has already shown the error. Save clicks made
+        ' while a post is still running are ignored.
         PostTransactionViewModel.SaveAction = Async Function()
+                                                  If PostTransactionViewModel.UpdateInProgress Then Return
+                                                  PostTransactionViewModel.UpdateInProgress = True
                                                   Dim lvSaveReplyContext As ServerReplyContext = Await WithdrawalDelegateAsync(PostTransactionViewModel)
                                                   If lvSaveReplyContext.Success Then
                                                       PostTransactionViewModel.ParentContainerViewModel.DisplayPanelCollectionViewModel.SelectedPanel = 0
                                                       PostTransactionViewModel.ParentContainerViewModel.DisplayPanelCollectionViewModel.DisplayPanels.Remove(lvDisplayPanel)
                                                   End If
+                                                  PostTransactionViewModel.UpdateInProgress = False
                                               End Function
         PostTransactionViewModel.ParentContainerViewModel.DisplayPanelCollectionViewModel.DisplayPanels.Add(lvDisplayPanel)
 
