@@ -57,6 +57,7 @@ Partial Public Class GroupMemberBillingViewModel
         ' The cached item is kept while its ID still equals GroupMemberID, so the linear search
         ' runs only after GroupMemberID changes or the cache is cleared.
         If m_GroupMemberID_GroupMemberLK Is Nothing OrElse m_GroupMemberID_GroupMemberLK.ID <> GroupMemberID Then
+          m_GroupMemberID_GroupMemberLK = Nothing
           If ParentCollection IsNot Nothing Then
             ' The search stops at the first ID match, so with duplicate IDs in the list the
             ' earlier entry wins.

@@ -505,9 +505,9 @@ Partial Public Class GroupMemberBillingViewModel
                 If m_AcademicYear_AcademicYearLK Is Nothing OrElse
                    m_AcademicYear_AcademicYearLK.ID <> Me.AcademicYear Then
                     ' Linear search. The first item whose ID equals the key wins, so duplicate IDs
-                    ' resolve to the earliest entry. When nothing matches, the cache keeps its
-                    ' previous value, which may be Nothing or an item for another key, and the
-                    ' search runs again on every read.
+                    ' resolve to the earliest entry. When nothing matches, the cache stays
+                    ' Nothing, and the search runs again on every read.
+                    m_AcademicYear_AcademicYearLK = Nothing
                     If ParentCollection IsNot Nothing Then
                         For Each itm As LKAcademicYearViewModel In ParentCollection.AcademicYearLK
                             If itm.ID = AcademicYear Then

@@ -430,6 +430,7 @@ Partial Public Class GroupMemberBillingViewModel
           If ParentCollection IsNot Nothing AndAlso ParentCollection.BursaryLK Is Nothing Then Return Nothing
           If ParentCollection Is Nothing AndAlso BursaryLK Is Nothing Then Return Nothing
           If m_Bursary2_BursaryLK Is Nothing OrElse m_Bursary2_BursaryLK.ID <> Bursary2 Then
+            m_Bursary2_BursaryLK = Nothing
             If ParentCollection IsNot Nothing Then
               For Each lk In ParentCollection.BursaryLK
                 If lk.ID = Bursary2 Then
@@ -554,6 +555,7 @@ Partial Public Class GroupMemberBillingViewModel
           If ParentCollection IsNot Nothing AndAlso ParentCollection.RemissionLK Is Nothing Then Return Nothing
           If ParentCollection Is Nothing AndAlso RemissionLK Is Nothing Then Return Nothing
           If m_Remission_RemissionLK Is Nothing OrElse m_Remission_RemissionLK.ID <> Remission Then
+            m_Remission_RemissionLK = Nothing
             If ParentCollection IsNot Nothing Then
               For Each lk In ParentCollection.RemissionLK
                 If lk.ID = Remission Then
