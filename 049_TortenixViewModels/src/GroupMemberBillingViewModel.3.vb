@@ -722,7 +722,7 @@ Partial Public Class GroupMemberBillingViewModel
             If Bootstrapper.isDesignMode Then
                 Return 1
             Else
-                Return Me.AcademicYear_AcademicYearLK?.DefaultSessions
+                Return If(Me.AcademicYear_AcademicYearLK?.DefaultSessions, CByte(0))
             End If
         End Get
     End Property
@@ -763,7 +763,7 @@ Partial Public Class GroupMemberBillingViewModel
             If Bootstrapper.isDesignMode Then
                 Return 1
             Else
-                Return Me.AcademicYear_AcademicYearLK?.DefaultMaxSessions
+                Return If(Me.AcademicYear_AcademicYearLK?.DefaultMaxSessions, 0)
             End If
         End Get
     End Property
@@ -809,7 +809,7 @@ Partial Public Class GroupMemberBillingViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return Me.AcademicYear_AcademicYearLK?.Archive
+                Return If(Me.AcademicYear_AcademicYearLK?.Archive, False)
             End If
         End Get
     End Property
