@@ -596,6 +596,7 @@ Partial Public Class GroupMemberViewModel
                 ' The list is searched only when the cache is empty or holds the entry for a
                 ' different Subject, so repeated reads cost one comparison.
                 If m_Subject_SubjectLK Is Nothing OrElse m_Subject_SubjectLK.ID <> Me.Subject Then
+                    m_Subject_SubjectLK = Nothing
                     If Not (Me.ParentCollection Is Nothing) Then
                         'this block will be called when the lookup data is from an RSG i.e. linked data
                         For Each LKSubjectViewModel As LKSubjectViewModel In ParentCollection.SubjectLK

@@ -462,6 +462,7 @@ Partial Public Class GroupMemberViewModel
           ' The cached item is reused only while its ID equals LeaveReason. Any other ID forces a
           ' new scan, so a direct change to LeaveReason is picked up on the next read.
           If m_LeaveReason_LeaveReasonLK Is Nothing OrElse m_LeaveReason_LeaveReasonLK.ID <> LeaveReason Then
+            m_LeaveReason_LeaveReasonLK = Nothing
             ' The parent collection's list takes precedence. The item's own LeaveReasonLK is
             ' searched only when the item belongs to no collection.
             If ParentCollection IsNot Nothing Then
@@ -610,6 +611,7 @@ Partial Public Class GroupMemberViewModel
           ' The cache is kept only while its ID matches AdditionalInformationForm, so a changed ID
           ' triggers a fresh scan.
           If m_AdditionalInformationForm_TortenixFormLK Is Nothing OrElse m_AdditionalInformationForm_TortenixFormLK.ID <> AdditionalInformationForm Then
+            m_AdditionalInformationForm_TortenixFormLK = Nothing
             If ParentCollection IsNot Nothing Then
               For Each item As LKTortenixFormViewModel In ParentCollection.TortenixFormLK
                 If item.ID = AdditionalInformationForm Then
