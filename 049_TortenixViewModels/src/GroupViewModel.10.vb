@@ -731,7 +731,8 @@ Partial Public Class GroupViewModel
       ' picked up on the next read without a separate refresh.
       If m_ActivitySection_ActivitySectionLK Is Nothing OrElse m_ActivitySection_ActivitySectionLK.ID <> Me.ActivitySection Then
         ' Linear scan: the first row with a matching ID is taken, so duplicate IDs resolve to the
-        ' earliest. If no row matches, the cache is left as it was.
+        ' earliest. If no row matches, the cache stays Nothing.
+        m_ActivitySection_ActivitySectionLK = Nothing
         For Each obj In Me.ActivitySectionLK
           If obj.ID = Me.ActivitySection Then
             m_ActivitySection_ActivitySectionLK = obj

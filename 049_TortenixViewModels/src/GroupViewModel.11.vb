@@ -177,8 +177,9 @@ Partial Public Class GroupViewModel
                 If ActivityLevelLK Is Nothing Then Return Nothing
                 ' The cached entry is reused while its ID still matches ActivityLevel, and the
                 ' list is only scanned again when the level changes. If no entry matches, the
-                ' field keeps whatever it held before.
+                ' field stays Nothing.
                 If m_ActivityLevel_ActivityLevelLK Is Nothing OrElse m_ActivityLevel_ActivityLevelLK.ID <> ActivityLevel Then
+                    m_ActivityLevel_ActivityLevelLK = Nothing
                     For Each lk As LKActivityLevelViewModel In ActivityLevelLK
                         If lk.ID = ActivityLevel Then
                             m_ActivityLevel_ActivityLevelLK = lk

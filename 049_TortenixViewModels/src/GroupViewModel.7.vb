@@ -576,6 +576,7 @@ Partial Public Class GroupViewModel
                     ' Department changes, the lookup list is searched in order and the first
                     ' entry with that ID becomes the cache.
                     If m_Department_DepartmentLK Is Nothing OrElse m_Department_DepartmentLK.ID <> Me.Department Then
+                        m_Department_DepartmentLK = Nothing
                         For Each bk As LKDepartmentViewModel In Me.DepartmentLK
                             If bk.ID = Me.Department Then
                                 m_Department_DepartmentLK = bk
@@ -746,6 +747,7 @@ Partial Public Class GroupViewModel
                     ' Otherwise the list is searched in order and the first matching entry is
                     ' cached.
                     If m_LedgerCode_LedgerCodeLK Is Nothing OrElse m_LedgerCode_LedgerCodeLK.ID <> Me.LedgerCode Then
+                        m_LedgerCode_LedgerCodeLK = Nothing
                         For Each bk As LKLedgerCodeViewModel In Me.LedgerCodeLK
                             If bk.ID = Me.LedgerCode Then
                                 m_LedgerCode_LedgerCodeLK = bk
@@ -948,6 +950,7 @@ Partial Public Class GroupViewModel
                 ' The cached centre is reused while its ID matches CentreID. Otherwise the
                 ' list is searched and the first matching entry is cached.
                 If m_CentreID_CentreLK Is Nothing OrElse m_CentreID_CentreLK.ID <> Me.CentreID Then
+                    m_CentreID_CentreLK = Nothing
                     For Each bk As LKCentreViewModel In Me.CentreLK
                         If bk.ID = Me.CentreID Then
                             m_CentreID_CentreLK = bk
