@@ -121,7 +121,7 @@ Partial Public Class GroupViewModel
         ' request flags read as unset.
         Return Nothing
       End If
-      Return Me.ServiceType_ServiceTypeLK?.RequestMedicalNotes
+      Return If(Me.ServiceType_ServiceTypeLK?.RequestMedicalNotes, False)
     End Get
   End Property
   Public ReadOnly Property ServiceType_RequestMedicalNotes_Label() As String
@@ -156,7 +156,7 @@ Partial Public Class GroupViewModel
       If Bootstrapper.isDesignMode = True Then  'dont try and read db values in designmode
         Return Nothing
       End If
-      Return Me.ServiceType_ServiceTypeLK?.RequestSpecialAccess
+      Return If(Me.ServiceType_ServiceTypeLK?.RequestSpecialAccess, False)
     End Get
   End Property
   Public ReadOnly Property ServiceType_RequestSpecialAccess_Label() As String
@@ -188,7 +188,7 @@ Partial Public Class GroupViewModel
       If Bootstrapper.isDesignMode = True Then  'dont try and read db values in designmode
         Return Nothing
       End If
-      Return Me.ServiceType_ServiceTypeLK?.RequestPupilConsents
+      Return If(Me.ServiceType_ServiceTypeLK?.RequestPupilConsents, False)
     End Get
   End Property
   Public ReadOnly Property ServiceType_RequestPupilConsents_Label() As String
@@ -220,7 +220,7 @@ Partial Public Class GroupViewModel
       If Bootstrapper.isDesignMode = True Then  'dont try and read db values in designmode
         Return Nothing
       End If
-      Return Me.ServiceType_ServiceTypeLK?.RequestShareInfo
+      Return If(Me.ServiceType_ServiceTypeLK?.RequestShareInfo, False)
     End Get
   End Property
   Public ReadOnly Property ServiceType_RequestShareInfo_Label() As String
@@ -252,7 +252,7 @@ Partial Public Class GroupViewModel
       If Bootstrapper.isDesignMode = True Then  'dont try and read db values in designmode
         Return Nothing
       End If
-      Return Me.ServiceType_ServiceTypeLK?.RequestEthnicity
+      Return If(Me.ServiceType_ServiceTypeLK?.RequestEthnicity, False)
     End Get
   End Property
   Public ReadOnly Property ServiceType_RequestEthnicity_Label() As String
@@ -284,7 +284,7 @@ Partial Public Class GroupViewModel
       If Bootstrapper.isDesignMode = True Then  'dont try and read db values in designmode
         Return Nothing
       End If
-      Return Me.ServiceType_ServiceTypeLK?.RequestFSM
+      Return If(Me.ServiceType_ServiceTypeLK?.RequestFSM, False)
     End Get
   End Property
   Public ReadOnly Property ServiceType_RequestFSM_Label() As String
@@ -316,7 +316,7 @@ Partial Public Class GroupViewModel
       If Bootstrapper.isDesignMode = True Then  'dont try and read db values in designmode
         Return Nothing
       End If
-      Return Me.ServiceType_ServiceTypeLK?.RequestLAC
+      Return If(Me.ServiceType_ServiceTypeLK?.RequestLAC, False)
     End Get
   End Property
   Public ReadOnly Property ServiceType_RequestLAC_Label() As String
@@ -348,7 +348,7 @@ Partial Public Class GroupViewModel
       If Bootstrapper.isDesignMode = True Then  'dont try and read db values in designmode
         Return Nothing
       End If
-      Return Me.ServiceType_ServiceTypeLK?.RequestSEN
+      Return If(Me.ServiceType_ServiceTypeLK?.RequestSEN, False)
     End Get
   End Property
   Public ReadOnly Property ServiceType_RequestSEN_Label() As String
@@ -380,7 +380,7 @@ Partial Public Class GroupViewModel
       If Bootstrapper.isDesignMode = True Then  'dont try and read db values in designmode
         Return Nothing
       End If
-      Return Me.ServiceType_ServiceTypeLK?.RequestPupilSchool
+      Return If(Me.ServiceType_ServiceTypeLK?.RequestPupilSchool, False)
     End Get
   End Property
   Public ReadOnly Property ServiceType_RequestPupilSchool_Label() As String
@@ -412,7 +412,7 @@ Partial Public Class GroupViewModel
       If Bootstrapper.isDesignMode = True Then  'dont try and read db values in designmode
         Return Nothing
       End If
-      Return Me.ServiceType_ServiceTypeLK?.RequestHasBeenInCare
+      Return If(Me.ServiceType_ServiceTypeLK?.RequestHasBeenInCare, False)
     End Get
   End Property
   Public ReadOnly Property ServiceType_RequestHasBeenInCare_Label() As String
@@ -444,7 +444,7 @@ Partial Public Class GroupViewModel
       If Bootstrapper.isDesignMode = True Then  'dont try and read db values in designmode
         Return Nothing
       End If
-      Return Me.ServiceType_ServiceTypeLK?.RequestIsCarer
+      Return If(Me.ServiceType_ServiceTypeLK?.RequestIsCarer, False)
     End Get
   End Property
   Public ReadOnly Property ServiceType_RequestIsCarer_Label() As String
@@ -476,7 +476,7 @@ Partial Public Class GroupViewModel
       If Bootstrapper.isDesignMode = True Then  'dont try and read db values in designmode
         Return Nothing
       End If
-      Return Me.ServiceType_ServiceTypeLK?.RequestInterest
+      Return If(Me.ServiceType_ServiceTypeLK?.RequestInterest, False)
     End Get
   End Property
   Public ReadOnly Property ServiceType_RequestInterest_Label() As String
@@ -508,7 +508,7 @@ Partial Public Class GroupViewModel
       If Bootstrapper.isDesignMode = True Then  'dont try and read db values in designmode
         Return Nothing
       End If
-      Return Me.ServiceType_ServiceTypeLK?.RequestNationality
+      Return If(Me.ServiceType_ServiceTypeLK?.RequestNationality, False)
     End Get
   End Property
   Public ReadOnly Property ServiceType_RequestNationality_Label() As String
@@ -688,7 +688,7 @@ Partial Public Class GroupViewModel
       If Bootstrapper.isDesignMode = True Then  'dont try and read db values in designmode
         Return Nothing
       End If
-      Return Me.ServiceType_ServiceTypeLK?.Archive
+      Return If(Me.ServiceType_ServiceTypeLK?.Archive, False)
     End Get
   End Property
   Public ReadOnly Property ServiceType_Archive_Label() As String

@@ -390,7 +390,7 @@ Partial Public Class GroupViewModel
             ' Design mode returns a fixed False so the designer needs no teacher.
             If Bootstrapper.isDesignMode Then Return False
 
-            Return TeacherID_TeacherLK?.BlockAllCommunication
+            Return If(TeacherID_TeacherLK?.BlockAllCommunication, False)
         End Get
     End Property
 
@@ -518,7 +518,7 @@ Partial Public Class GroupViewModel
         Get
             If Bootstrapper.isDesignMode Then Return False
 
-            Return TeacherID_TeacherLK?.Archive
+            Return If(TeacherID_TeacherLK?.Archive, False)
         End Get
     End Property
 
@@ -687,7 +687,7 @@ Partial Public Class GroupViewModel
         Get
             If Bootstrapper.isDesignMode Then Return False
 
-            Return [Department_DepartmentLK]?.Archive
+            Return If([Department_DepartmentLK]?.Archive, False)
         End Get
     End Property
 
@@ -896,7 +896,7 @@ Partial Public Class GroupViewModel
         Get
             If Bootstrapper.isDesignMode Then Return False
 
-            Return [LedgerCode_LedgerCodeLK]?.Archive
+            Return If([LedgerCode_LedgerCodeLK]?.Archive, False)
         End Get
     End Property
 
