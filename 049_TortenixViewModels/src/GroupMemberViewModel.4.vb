@@ -61,7 +61,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property GroupID_EnrolmentFee As Decimal
         Get
             If Bootstrapper.isDesignMode Then Return 1
-            Return GroupID_GroupLK?.EnrolmentFee
+            Return If(GroupID_GroupLK?.EnrolmentFee, 0D)
         End Get
     End Property
 
@@ -153,7 +153,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property GroupID_GAEnabled As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
-            Return GroupID_GroupLK?.GAEnabled
+            Return If(GroupID_GroupLK?.GAEnabled, False)
         End Get
     End Property
 
@@ -303,7 +303,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property GroupID_CentreID As Guid
         Get
             If Bootstrapper.isDesignMode Then Return New Guid("00000000-0000-0000-0000-000000000000")
-            Return GroupID_GroupLK?.CentreID
+            Return If(GroupID_GroupLK?.CentreID, Guid.Empty)
         End Get
     End Property
 
@@ -339,7 +339,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property GroupID_ServiceType As Guid
         Get
             If Bootstrapper.isDesignMode Then Return New Guid("00000000-0000-0000-0000-000000000000")
-            Return GroupID_GroupLK?.ServiceType
+            Return If(GroupID_GroupLK?.ServiceType, Guid.Empty)
         End Get
     End Property
 
@@ -375,7 +375,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property GroupID_StartDateOption As Byte
         Get
             If Bootstrapper.isDesignMode Then Return 1
-            Return GroupID_GroupLK?.StartDateOption
+            Return If(GroupID_GroupLK?.StartDateOption, CByte(0))
         End Get
     End Property
 
@@ -440,7 +440,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property GroupID_AgeFrom As Byte
         Get
             If Bootstrapper.isDesignMode Then Return 1
-            Return GroupID_GroupLK?.AgeFrom
+            Return If(GroupID_GroupLK?.AgeFrom, CByte(0))
         End Get
     End Property
 
@@ -476,7 +476,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property GroupID_AgeTo As Byte
         Get
             If Bootstrapper.isDesignMode Then Return 1
-            Return GroupID_GroupLK?.AgeTo
+            Return If(GroupID_GroupLK?.AgeTo, CByte(0))
         End Get
     End Property
 
@@ -512,7 +512,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property GroupID_IncludeInCatalog As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
-            Return GroupID_GroupLK?.IncludeInCatalog
+            Return If(GroupID_GroupLK?.IncludeInCatalog, False)
         End Get
     End Property
 
@@ -696,7 +696,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property GroupID_ImageExists As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
-            Return GroupID_GroupLK?.ImageExists
+            Return If(GroupID_GroupLK?.ImageExists, False)
         End Get
     End Property
 
@@ -732,7 +732,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property GroupID_UsePart As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
-            Return GroupID_GroupLK?.UsePart
+            Return If(GroupID_GroupLK?.UsePart, False)
         End Get
     End Property
 
@@ -768,7 +768,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property GroupID_UseMemberNo As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
-            Return GroupID_GroupLK?.UseMemberNo
+            Return If(GroupID_GroupLK?.UseMemberNo, False)
         End Get
     End Property
 
@@ -804,7 +804,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property GroupID_Archive As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
-            Return GroupID_GroupLK?.Archive
+            Return If(GroupID_GroupLK?.Archive, False)
         End Get
     End Property
 
@@ -896,7 +896,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property PupilID_PupilNo As Integer
         Get
             If Bootstrapper.isDesignMode Then Return 1
-            Return Me.PupilID_PupilLK?.PupilNo
+            Return If(Me.PupilID_PupilLK?.PupilNo, 0)
         End Get
     End Property
 

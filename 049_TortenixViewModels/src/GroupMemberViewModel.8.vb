@@ -119,7 +119,7 @@ Partial Public Class GroupMemberViewModel
     Get
       If Bootstrapper.isDesignMode() Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-      Return AuditionApplicant_AuditionApplicantLK?.PupilID
+      Return If(AuditionApplicant_AuditionApplicantLK?.PupilID, Guid.Empty)
     End Get
   End Property
 
@@ -159,7 +159,7 @@ Partial Public Class GroupMemberViewModel
     Get
       If Bootstrapper.isDesignMode() Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-      Return AuditionApplicant_AuditionApplicantLK?.Debtor
+      Return If(AuditionApplicant_AuditionApplicantLK?.Debtor, Guid.Empty)
     End Get
   End Property
 
@@ -199,7 +199,7 @@ Partial Public Class GroupMemberViewModel
     Get
       If Bootstrapper.isDesignMode() Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-      Return AuditionApplicant_AuditionApplicantLK?.Booker
+      Return If(AuditionApplicant_AuditionApplicantLK?.Booker, Guid.Empty)
     End Get
   End Property
 
@@ -370,7 +370,7 @@ Partial Public Class GroupMemberViewModel
     Get
       If Bootstrapper.isDesignMode() Then Return CDate("01-Jan-2000")
 
-      Return AuditionApplicant_AuditionApplicantLK?.ApplicationDateTime
+      Return If(AuditionApplicant_AuditionApplicantLK?.ApplicationDateTime, Date.MinValue)
     End Get
   End Property
 
@@ -480,7 +480,7 @@ Partial Public Class GroupMemberViewModel
       ' under the View-mode zero test.
       If Bootstrapper.isDesignMode() Then Return 1
 
-      Return AuditionApplicant_AuditionApplicantLK?.Fee
+      Return If(AuditionApplicant_AuditionApplicantLK?.Fee, 0D)
     End Get
   End Property
 
@@ -582,7 +582,7 @@ Partial Public Class GroupMemberViewModel
     Get
       If Bootstrapper.isDesignMode() Then Return 1
 
-      Return AuditionApplicant_AuditionApplicantLK?.DiscountCodeAmt
+      Return If(AuditionApplicant_AuditionApplicantLK?.DiscountCodeAmt, 0D)
     End Get
   End Property
 
@@ -727,7 +727,7 @@ Partial Public Class GroupMemberViewModel
     Get
       If Bootstrapper.isDesignMode() Then Return 1
 
-      Return AuditionApplicant_AuditionApplicantLK?.Bursary1Amt
+      Return If(AuditionApplicant_AuditionApplicantLK?.Bursary1Amt, 0D)
     End Get
   End Property
 
@@ -783,7 +783,7 @@ Partial Public Class GroupMemberViewModel
     Get
       If Bootstrapper.isDesignMode() Then Return 1
 
-      Return AuditionApplicant_AuditionApplicantLK?.Bursary2Amt
+      Return If(AuditionApplicant_AuditionApplicantLK?.Bursary2Amt, 0D)
     End Get
   End Property
 
@@ -842,7 +842,7 @@ Partial Public Class GroupMemberViewModel
     Get
       If Bootstrapper.isDesignMode() Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-      Return AuditionApplicant_AuditionApplicantLK?.VATCode
+      Return If(AuditionApplicant_AuditionApplicantLK?.VATCode, Guid.Empty)
     End Get
   End Property
 
