@@ -131,12 +131,13 @@ Partial Public Class GroupMemberViewModel
                         Exit Select
                     End If
 
-                    Me.ContactTagLK = New List(Of LKContactTagViewModel)()
+                    Dim ContactTagLK As New List(Of LKContactTagViewModel)()
                     For Each M As LKContactTagModel In rc.ModelList
                         Dim VM As New LKContactTagViewModel()
                         VM.LKContactTagModel = M
-                        Me.ContactTagLK.Add(VM)
+                        ContactTagLK.Add(VM)
                     Next
+                    Me.ContactTagLK = ContactTagLK
                     Me.RaisePropertyChanged("ContactTagLK")
                 End If
         End Select
