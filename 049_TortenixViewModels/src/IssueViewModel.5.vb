@@ -22,6 +22,7 @@ Partial Public Class IssueViewModel
                 End If
                 ' Try to get the IssueTeam LK record if we don't already have it, or if it no longer corresponds to the FK
                 If m_IssueTeam_IssueTeamLK Is Nothing OrElse m_IssueTeam_IssueTeamLK.ID <> IssueTeam Then
+                    m_IssueTeam_IssueTeamLK = Nothing
                     If ParentCollection IsNot Nothing Then
                         For Each lk In ParentCollection.IssueTeamLK
                             If lk.ID = IssueTeam Then
@@ -183,6 +184,7 @@ Partial Public Class IssueViewModel
             End If
             ' Try to get the IssueArea LK record if we don't already have it, or if it no longer corresponds to the FK
             If m_IssueArea_IssueAreaLK Is Nothing OrElse m_IssueArea_IssueAreaLK.ID <> IssueArea Then
+                m_IssueArea_IssueAreaLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each lk In ParentCollection.IssueAreaLK
                         If lk.ID = IssueArea Then
