@@ -683,7 +683,7 @@ Partial Public Class HireViewModel
 
       ' A missing booker reads as False, which looks the same as a booker who is not an
       ' individual.
-      Return Booker_BookerLK?.Individual
+      Return If(Booker_BookerLK?.Individual, False)
     End Get
   End Property
 

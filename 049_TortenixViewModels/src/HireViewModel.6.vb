@@ -329,7 +329,7 @@ Partial Public Class HireViewModel
     Get
       If Bootstrapper.isDesignMode Then Return _
       False
-      Return Booker_BookerLK?.BlockAllCommunication
+      Return If(Booker_BookerLK?.BlockAllCommunication, False)
     End Get
   End Property
 
@@ -371,7 +371,7 @@ Partial Public Class HireViewModel
     Get
       If Bootstrapper.isDesignMode Then Return _
       False
-      Return Booker_BookerLK?.Archive
+      Return If(Booker_BookerLK?.Archive, False)
     End Get
   End Property
 
