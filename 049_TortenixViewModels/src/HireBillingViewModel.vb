@@ -287,7 +287,7 @@ Partial Public Class HireBillingViewModel
                 ' With no academic years to choose from, a message is shown and AcademicYear stays
                 ' empty, so AcademicYear_IsChecked still reads False. The notification raised
                 ' below then lets a bound check box go back to unchecked.
-                If AvailableAcademicYearLK.Count = 0 Then
+                If AvailableAcademicYearLK Is Nothing OrElse AvailableAcademicYearLK.Count = 0 Then
                     DisplayMessage("Select " & AcademicYear_Label, "No 'Academic Years' found. Please close this form and define at least one 'Academic Year' in order to select this option")
                 Else
                     ' Checking the box picks the first entry of AvailableAcademicYearLK.
@@ -475,7 +475,7 @@ Partial Public Class HireBillingViewModel
             Else
                 ' With no bursaries defined, Bursary1 stays empty and the check box reads False
                 ' again once the notification below is raised.
-                If AvailableBursaryLK.Count = 0 Then
+                If AvailableBursaryLK Is Nothing OrElse AvailableBursaryLK.Count = 0 Then
                     DisplayMessage("Select " & Bursary1_Label, "No 'Bursarys' found. Please close this form and define at least one 'Bursary' in order to select this option")
                 Else
                     Bursary1_BursaryLK = AvailableBursaryLK(0)
@@ -653,7 +653,7 @@ Partial Public Class HireBillingViewModel
             Else
                 ' Bursary2 draws from the same AvailableBursaryLK as Bursary1, so checking both
                 ' boxes starts both on the same first bursary.
-                If AvailableBursaryLK.Count = 0 Then
+                If AvailableBursaryLK Is Nothing OrElse AvailableBursaryLK.Count = 0 Then
                     DisplayMessage("Select " & Bursary2_Label, "No 'Bursarys' found. Please close this form and define at least one 'Bursary' in order to select this option")
                 Else
                     Bursary2_BursaryLK = AvailableBursaryLK(0)
