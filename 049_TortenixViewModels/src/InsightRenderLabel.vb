@@ -272,7 +272,7 @@ Public Class InsightRenderLabel
           BottomBorderGeometry = String.Format("M0,{0} L{1},{0}", Me.Height + 2, Me.Width + 1)
         ElseIf CShort(Me.RightBorder) <> 0 Then
           'Then there is a ight border so continue past that end
-          BottomBorderGeometry = String.Format("M1,{0} L{1},{0}", Me.Height + 2, Me.Width + 1)
+          BottomBorderGeometry = String.Format("M1,{0} L{1},{0}", Me.Height + 2, Me.Width + 2)
         Else
           BottomBorderGeometry = String.Format("M1,{0} L{1},{0}", Me.Height + 2, Me.Width)
         End If
@@ -305,7 +305,7 @@ Public Class InsightRenderLabel
           RightBorderGeometry = String.Format("M{0},0 L{0},{1}", Me.Width + 2, Me.Height + 1)
         ElseIf CShort(Me.BottomBorder) <> 0 Then
           'Then there is a ight border so continue past that end
-          RightBorderGeometry = String.Format("M{0},1 L{0},{1}", Me.Width + 2, Me.Height + 1)
+          RightBorderGeometry = String.Format("M{0},1 L{0},{1}", Me.Width + 2, Me.Height + 2)
         Else
           RightBorderGeometry = String.Format("M{0},1 L{0},{1}", Me.Width + 2, Me.Height)
         End If
