@@ -77,8 +77,8 @@ Public Class LKAcademicYearTermViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        ' Expects an item with this ID in vmLK.
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        ' An ID that is not in vmLK is ignored.
+        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
 

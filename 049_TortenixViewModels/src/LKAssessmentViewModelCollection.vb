@@ -88,9 +88,9 @@ Public Class LKAssessmentViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ByVal ID As System.Guid)
 
-        ' ID must belong to a loaded item. Otherwise LKItem is Nothing.
+        ' An ID that does not belong to a loaded item is ignored.
         Dim LKItem = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault()
-        LKItem.LookupChanged("")
+        If LKItem IsNot Nothing Then LKItem.LookupChanged("")
 
     End Sub
 
