@@ -37,7 +37,7 @@ Public Class LKAuditionApplicantItemViewModelCollection
                     Return Nothing
                 End If
 
-                Dim FilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim FilteredList As IEnumerable(Of LKAuditionApplicantItemViewModel) = GetFilteredLKList()
 
                 If FilteredList IsNot Nothing Then
                     Return FilteredList

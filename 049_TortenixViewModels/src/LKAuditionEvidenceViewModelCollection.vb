@@ -37,7 +37,7 @@ Public Class LKAuditionEvidenceViewModelCollection
                     End If
                     Return Nothing
                 End If
-                Dim filteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim filteredList As IEnumerable(Of LKAuditionEvidenceViewModel) = GetFilteredLKList()
                 If filteredList IsNot Nothing Then Return filteredList
                 ' Archived records are shown only when IncludeArchive is set. Either way, at most
                 ' LookupTakeNo records are returned.

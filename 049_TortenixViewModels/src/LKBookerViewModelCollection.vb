@@ -24,7 +24,7 @@ Public Class LKBookerViewModelCollection
                     End If
                     Return Nothing
                 Else
-                    Dim ilistFilteredBooker As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim ilistFilteredBooker As IEnumerable(Of LKBookerViewModel) = GetFilteredLKList()
                     If ilistFilteredBooker Is Nothing Then
                         If EnsembleViewModel.IncludeArchive Then
                             ' Archived entries are kept only when IncludeArchive is set; either
