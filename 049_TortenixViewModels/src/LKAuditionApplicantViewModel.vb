@@ -950,7 +950,7 @@ Partial Public Class LKAuditionApplicantViewModel
             If Bootstrapper.isDesignMode OrElse LKAuditionApplicantModel Is Nothing Then
                 ' The design-time date is a real value, so LeaveRequestDate_Visible shows the
                 ' field in design mode.
-                LeaveRequestDate = CDate("01-Jan-2000")
+                LeaveRequestDate = New Date(2000, 1, 1)
             Else
                 If LKAuditionApplicantModel.LeaveRequestDate.HasValue Then
                     LeaveRequestDate = LKAuditionApplicantModel.LeaveRequestDate.Value
@@ -1115,7 +1115,7 @@ Partial Public Class LKAuditionApplicantViewModel
             If Bootstrapper.isDesignMode OrElse LKAuditionApplicantModel Is Nothing Then
                 ' The design-time finish date has a value, so the field is visible on the design
                 ' surface.
-                FinishDate = CDate("01-Jan-2000")
+                FinishDate = New Date(2000, 1, 1)
             Else
                 If LKAuditionApplicantModel.FinishDate.HasValue Then
                     FinishDate = LKAuditionApplicantModel.FinishDate.Value
@@ -1169,7 +1169,7 @@ Partial Public Class LKAuditionApplicantViewModel
             If Bootstrapper.isDesignMode OrElse LKAuditionApplicantModel Is Nothing Then
                 ' The design-time change request date has a value, so the field is visible on the
                 ' design surface.
-                ChangeRequestDate = CDate("01-Jan-2000")
+                ChangeRequestDate = New Date(2000, 1, 1)
             Else
                 If LKAuditionApplicantModel.ChangeRequestDate.HasValue Then
                     ChangeRequestDate = LKAuditionApplicantModel.ChangeRequestDate.Value
