@@ -752,7 +752,7 @@ Public Class LKBookerViewModel
             ' Writes through to the loaded account model. The getter adds the "@", so a value read
             ' from ZendevioName carries that prefix, and it is removed here before storing.
             If value IsNot Nothing AndAlso value.StartsWith("@") Then value = value.Substring(1)
-            If ChangePropertyValue(ZendevioContactModel.ZendevioName, value) Then
+            If ZendevioContactModel IsNot Nothing AndAlso ChangePropertyValue(ZendevioContactModel.ZendevioName, value) Then
                 RaisePropertyChanged("ZendevioName")
                 RaisePropertyChanged("ZendevioName_Visible")
             End If
