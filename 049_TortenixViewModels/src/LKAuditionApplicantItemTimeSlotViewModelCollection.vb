@@ -11,6 +11,7 @@ Public Class LKAuditionApplicantItemTimeSlotViewModelCollection
 #End Region
 
     Private m_vmLK As ObservableCollection(Of LKAuditionApplicantItemTimeSlotViewModel)
+    Private m_LoadingFilter As String
 
 #Region "Methods"
 
@@ -24,13 +25,20 @@ Public Class LKAuditionApplicantItemTimeSlotViewModelCollection
             Try
                 If vmLK Is Nothing Then
                     If Not LoadLargeTableLKRecords() Then
-                        If LKFilter.Length >= 3 Then
+                        ' Reads made while a search for the same filter is running start no other.
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim Filter As String = LKFilter
+                            m_LoadingFilter = Filter
                             Task.Run(Async Function()
                                          ' Doubling single quotes keeps the filter text inside
                                          ' the literal, and the trailing % makes a prefix
                                          ' match: filter O'Br gives AuditionItemTimeSlot like
                                          ' 'O''Br%'.
-                                         Await LoadLookupItemsAsync("AuditionItemTimeSlot like '" + LKFilter.Replace("'", "''") + "%'")
+                                         Try
+                                             Await LoadLookupItemsAsync("AuditionItemTimeSlot like '" + Filter.Replace("'", "''") + "%'")
+                                         Finally
+                                             If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                         End Try
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If

@@ -14,11 +14,20 @@ Public Class LKAuditionApplicantViewModelCollection
           If ( Not LoadLargeTableLKRecords() ) Then
             ' The server is queried only once the filter has three or more characters. Quotes are
             ' doubled to keep the text inside the literal, and the trailing % makes it a prefix
-            ' match: "O'Br" becomes Audition like 'O''Br%'.
-            If ( LKFilter.Length >= 3 ) Then Task.Run(Async Function()
-                                                        Await LoadLookupItemsAsync("Audition like '" & LKFilter.Replace("'", "''") & "%'", False)
-                                                        RaisePropertyChanged("vmFilteredLK")
-                                                      End Function).ConfigureAwait(False)
+            ' match: "O'Br" becomes Audition like 'O''Br%'. Reads made while a search for the same
+            ' filter is running start no other.
+            If ( LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter ) Then
+              Dim Filter As String = LKFilter
+              m_LoadingFilter = Filter
+              Task.Run(Async Function()
+                         Try
+                           Await LoadLookupItemsAsync("Audition like '" & Filter.Replace("'", "''") & "%'", False)
+                         Finally
+                           If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                         End Try
+                         RaisePropertyChanged("vmFilteredLK")
+                       End Function).ConfigureAwait(False)
+            End If
           End If
           ' The list reads as empty while the load runs; the task raises vmFilteredLK again when
           ' it finishes.
@@ -46,6 +55,7 @@ Public Class LKAuditionApplicantViewModelCollection
   End Property
   '/////////////////////////////////////////////////////
   Private m_vmLK As Collections.ObjectModel.ObservableCollection(Of LKAuditionApplicantViewModel)
+  Private m_LoadingFilter As String
   Public Property vmLK As Collections.ObjectModel.ObservableCollection(Of LKAuditionApplicantViewModel)
     Get
       Return m_vmLK

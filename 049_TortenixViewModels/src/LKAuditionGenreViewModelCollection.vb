@@ -21,14 +21,23 @@ Public Class LKAuditionGenreViewModelCollection
                     Else
                         ' With no local list, the server is queried only once at least 3
                         ' characters are typed. Single quotes are doubled so the text stays inside
-                        ' the SQL literal, e.g. O'B becomes Audition like 'O''B%'.
-                        If Me.LKFilter.Length >= 3 Then Task.Run(Async Function()
-                                                                      Await LoadLookupItemsAsync("Audition like '" & Me.LKFilter.Replace("'", "''") & "%'")
-                                                                      ' The load runs in the background, so the change is
-                                                                      ' raised again for bindings to re-read the property
-                                                                      ' once the list exists.
-                                                                      RaisePropertyChanged("vmFilteredLK")
-                                                                  End Function).ConfigureAwait(False)
+                        ' the SQL literal, e.g. O'B becomes Audition like 'O''B%'. Reads made while a
+                        ' search for the same filter is running start no other.
+                        If Me.LKFilter.Length >= 3 AndAlso Me.LKFilter <> m_LoadingFilter Then
+                            Dim Filter As String = Me.LKFilter
+                            m_LoadingFilter = Filter
+                            Task.Run(Async Function()
+                                         Try
+                                             Await LoadLookupItemsAsync("Audition like '" & Filter.Replace("'", "''") & "%'")
+                                         Finally
+                                             If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                         End Try
+                                         ' The load runs in the background, so the change is
+                                         ' raised again for bindings to re-read the property
+                                         ' once the list exists.
+                                         RaisePropertyChanged("vmFilteredLK")
+                                     End Function).ConfigureAwait(False)
+                        End If
                     End If
 
                     ' Until a load completes, callers get Nothing, not an empty list.
@@ -61,6 +70,7 @@ Public Class LKAuditionGenreViewModelCollection
     End Property
 
     Private m_vmLK As ObservableCollection(Of LKAuditionGenreViewModel)
+    Private m_LoadingFilter As String
     Public Property vmLK() As ObservableCollection(Of LKAuditionGenreViewModel)
         Get
             Return m_vmLK

@@ -14,9 +14,16 @@ Public Class LKAuditionItemTimeSlotViewModelCollection
                         'do nothing
                     Else
                         'Attempt lookup
-                        If LKFilter.Length >= 3 Then
+                        'Reads made while a search for the same filter is running start no other
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim Filter As String = LKFilter
+                            m_LoadingFilter = Filter
                             Dim t = Task.Run(Async Function()
-                                                 Await LoadLookupItemsAsync("AuditionItem like '" & LKFilter.Replace("'", "''") & "%'")
+                                                 Try
+                                                     Await LoadLookupItemsAsync("AuditionItem like '" & Filter.Replace("'", "''") & "%'")
+                                                 Finally
+                                                     If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                                 End Try
                                                  RaisePropertyChanged("vmFilteredLK")
                                              End Function).ConfigureAwait(False)
                         End If
@@ -56,6 +63,7 @@ Public Class LKAuditionItemTimeSlotViewModelCollection
         End Set
     End Property
     Private _vmLK As ObservableCollection(Of LKAuditionItemTimeSlotViewModel)
+    Private m_LoadingFilter As String
     Private Sub ListChanged(ByVal sender As Object, ByVal e As EventArgs)
     End Sub
     Public Sub SetSelected(ByVal Index As Integer)
