@@ -41,10 +41,10 @@ Partial Public Class IssueViewModel
             End If
         End Get
         Set(value As List(Of LKIssueClassificationViewModel))
-            ' The notice goes out only when ChangePropertyValue reports a change. It names
-            ' IssueClassification, not IssueClassificationLK, so listeners of the list property
-            ' itself get no notice from this line.
-            If ChangePropertyValue(m_IssueClassificationLK, value, "") Then RaisePropertyChanged("IssueClassification")
+            ' The notices go out only when ChangePropertyValue reports a change. They name both
+            ' IssueClassificationLK and IssueClassification, so listeners of the list and of the
+            ' value are both told.
+            If ChangePropertyValue(m_IssueClassificationLK, value, "") Then RaisePropertyChanged("IssueClassificationLK") : RaisePropertyChanged("IssueClassification")
         End Set
     End Property
 
@@ -78,7 +78,7 @@ Partial Public Class IssueViewModel
             End If
         End Get
         Set(value As List(Of LKIssueTeamViewModel))
-            If ChangePropertyValue(m_IssueTeamLK, value, "") Then RaisePropertyChanged("IssueTeam")
+            If ChangePropertyValue(m_IssueTeamLK, value, "") Then RaisePropertyChanged("IssueTeamLK") : RaisePropertyChanged("IssueTeam")
         End Set
     End Property
 
@@ -107,7 +107,7 @@ Partial Public Class IssueViewModel
             End If
         End Get
         Set(value As List(Of LKIssueAreaViewModel))
-            If ChangePropertyValue(m_IssueAreaLK, value, "") Then RaisePropertyChanged("IssueArea")
+            If ChangePropertyValue(m_IssueAreaLK, value, "") Then RaisePropertyChanged("IssueAreaLK") : RaisePropertyChanged("IssueArea")
         End Set
     End Property
 
