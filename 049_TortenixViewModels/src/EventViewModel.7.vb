@@ -280,7 +280,7 @@ Partial Public Class EventViewModel
       If Bootstrapper.isDesignMode Then
         Return False
       Else
-        Return Me.ServiceType_ServiceTypeLK?.OfferDiscountCodes
+        Return If(Me.ServiceType_ServiceTypeLK?.OfferDiscountCodes, False)
       End If
     End Get
   End Property
@@ -325,7 +325,7 @@ Partial Public Class EventViewModel
       If Bootstrapper.isDesignMode Then
         Return False
       Else
-        Return Me.ServiceType_ServiceTypeLK?.OfferBursary
+        Return If(Me.ServiceType_ServiceTypeLK?.OfferBursary, False)
       End If
     End Get
   End Property
@@ -370,7 +370,7 @@ Partial Public Class EventViewModel
       If Bootstrapper.isDesignMode Then
         Return False
       Else
-        Return Me.ServiceType_ServiceTypeLK?.Require2ndContact
+        Return If(Me.ServiceType_ServiceTypeLK?.Require2ndContact, False)
       End If
     End Get
   End Property
@@ -927,7 +927,7 @@ Partial Public Class EventViewModel
         ' Design mode shows a one-day window.
         Return 1
       Else
-        Return Me.ServiceType_ServiceTypeLK?.DaysEvaluationOffersOpen
+        Return If(Me.ServiceType_ServiceTypeLK?.DaysEvaluationOffersOpen, 0)
       End If
     End Get
   End Property
@@ -977,7 +977,7 @@ Partial Public Class EventViewModel
         ' Design mode shows a one-day window.
         Return 1
       Else
-        Return Me.ServiceType_ServiceTypeLK?.DaysWaitingListInvitesOpen
+        Return If(Me.ServiceType_ServiceTypeLK?.DaysWaitingListInvitesOpen, 0)
       End If
     End Get
   End Property
