@@ -1821,7 +1821,7 @@ Partial Public Class ReportDocument
                                                 ' are queued. They are stretched when that sub area
                                                 ' is drawn, or cut at a page break.
                                                 If SubArea.Name <> BasicShapeClass.BottomSubArea Then
-                                                    ShapeDrawings.Add(New ShapeDrawing(BasicShapeClass, Rectangle, vPagePosition + SubAreaOffset + BasicShapeClass.VertOffset, BasicShapeClass.HorizOffset))
+                                                    ShapeDrawings.Add(New ShapeDrawing(BasicShapeClass, Rectangle, vPagePosition + SubAreaOffset + BasicShapeClass.VertOffset, hPagePosition + BasicShapeClass.HorizOffset))
                                                 End If
                                             End If
 
