@@ -103,6 +103,9 @@ Public Class InsightSubReport
 
     ' Load up the header
     Name = ReportDesign.Name
+    PageHeight = ReportDesign.PageHeight
+    LinkFilter = ReportDesign.LinkFilter
+    DisplayIfNoData = ReportDesign.DisplayIfNoData
 
   End Sub
 
