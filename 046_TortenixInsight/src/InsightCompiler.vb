@@ -13,8 +13,8 @@ Public Class InsightCompiler
     Dim ReportList As New List(Of InsightReportBase)
     Dim sb As System.Text.StringBuilder
     ''' <summary>
-    ''' Replaced by the compiler's collection when a compile fails; read it after catching the
-    ''' exception from Compile.
+    ''' Emptied at the start of each Compile and replaced by the compiler's collection when a
+    ''' compile fails; read it after catching the exception from Compile.
     ''' </summary>
     Dim m_oCompilerErrors As New System.CodeDom.Compiler.CompilerErrorCollection
 
@@ -86,6 +86,7 @@ Public Class InsightCompiler
         Params.GenerateInMemory = True
 
         sb = New System.Text.StringBuilder("")
+        m_oCompilerErrors = New System.CodeDom.Compiler.CompilerErrorCollection
         ' The primary report goes in first, and FindSubReports then appends the sub-reports.
         ' BuildHeader depends on the full list.
         ReportList.Clear()
