@@ -347,7 +347,8 @@ Public MustInherit Class InsightReportBase
 
     ''' <summary>
     ''' A report returns itself. A template returns its parent, or itself when it has none. A
-    ''' subreport climbs Parent until it reaches an InsightReport.
+    ''' subreport climbs Parent until it reaches an InsightReport or a template, and returns that
+    ''' one's primary report.
     ''' </summary>
     Public Function PrimaryReport() As InsightReportShared
         If Me.isReport Then
@@ -360,13 +361,13 @@ Public MustInherit Class InsightReportBase
             End If
         Else
             ' Each parent up the chain must be an InsightReportBase, and the chain must reach an
-            ' InsightReport. Otherwise the cast throws InvalidCastException, or a Nothing parent
-            ' throws NullReferenceException.
+            ' InsightReport or a template. Otherwise the cast throws InvalidCastException, or a
+            ' Nothing parent throws NullReferenceException.
             Dim m_Report As InsightReportBase = CType(Me.asSubReport.Parent, InsightReportBase)
-            Do Until m_Report.isReport = True
+            Do Until m_Report.isReportOrTemplate = True
                 m_Report = CType(m_Report.Parent, InsightReportBase)
             Loop
-            Return CType(m_Report, InsightReportShared)
+            Return m_Report.PrimaryReport()
         End If
 
     End Function
