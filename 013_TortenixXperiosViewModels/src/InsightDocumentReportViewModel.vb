@@ -1859,7 +1859,7 @@ CreatePagesAtLevelOne:
 												InsightRenderObject.Fill = DField.Background
 												InsightRenderObject.Stroke = DField.Foreground
 												InsightRenderObject.StrokeThickness = 1
-												InsightRenderObject.Top = Me.Design.TopMargin + vPagePosition + DField.VertOffset
+												InsightRenderObject.Top = Me.Design.TopMargin + vPagePosition + vStartPostion + DField.VertOffset
 												InsightRenderObject.Left = hPagePosition + Me.Design.LeftMargin + DField.HorizOffset
 												InsightRenderObject.RadiusX = CType(DField, RectangleShape).RadiusX
 												InsightRenderObject.RadiusY = CType(DField, RectangleShape).RadiusY
