@@ -1867,7 +1867,7 @@ CreatePagesAtLevelOne:
 												' A shape whose bottom is in a later sub area stays
 												' open in ShapeDrawings until that sub area is drawn
 												' or a page break closes it.
-												If Not AreaRow.Name = DField.BottomSubArea Then Me.ShapeDrawings.Add(New ShapeDrawing(DField, InsightRenderObject, vPagePosition + vStartPostion + DField.VertOffset, DField.HorizOffset))
+												If Not AreaRow.Name = DField.BottomSubArea Then Me.ShapeDrawings.Add(New ShapeDrawing(DField, InsightRenderObject, vPagePosition + vStartPostion + DField.VertOffset, hPagePosition + DField.HorizOffset))
 											End If
 										Case ShapeTypeEnum.Line
 											' PropertySetter runs on a clone, so the design
