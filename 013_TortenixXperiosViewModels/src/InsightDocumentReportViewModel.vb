@@ -2016,7 +2016,7 @@ CreatePagesAtLevelOne:
 					If FieldData Is Nothing Then
 						InsightRenderObject.Text = ""
 					Else
-						InsightRenderObject.Text = String.Format("{0:dd-MMM-yy}", FieldData.ToString)
+						InsightRenderObject.Text = String.Format("{0:dd-MMM-yy}", FieldData)
 					End If
 				Else
 					If DField.HeightCanGrow Then
