@@ -134,7 +134,7 @@ Public Class InsightFunctions
                         End If
                     End If
                 Loop
-            Else
+            ElseIf Design.Details.Count > 0 AndAlso Design.Details.Item(0).Name = AreaName Then
                 Return Design.Details.Item(0)
             End If
         End If
