@@ -405,10 +405,12 @@ Public Class InsightRenderLabel
             ' order top, right, bottom, left. Border types other than None do not change the
             ' shape. The right edge sits at Width + 2 and the bottom edge at Height + 2. A
             ' side starts at 0 when its left or top neighbour exists, otherwise at 1. It ends
-            ' at Width or Height plus one for each neighbouring side present. Width 100 and
-            ' Height 20 with all four sides gives "M0,0 L102,0 M102,0 L102,22 M0,22 L102,22
-            ' M0,0 L0,22". With only the top side it gives "M1,0 L100,0". The additions are
-            ' done in Integer, so a Width of 32767 still formats.
+            ' at Width + 2 or Height + 2 when its right or bottom neighbour exists, so the
+            ' corners meet, otherwise at Width or Height, plus one when its left or top
+            ' neighbour exists. Width 100 and Height 20 with all four sides gives "M0,0
+            ' L102,0 M102,0 L102,22 M0,22 L102,22 M0,0 L0,22". With only the top side it
+            ' gives "M1,0 L100,0". The additions are done in Integer, so a Width of 32767
+            ' still formats.
             Dim TopPath As String = ""
             Dim LeftPath As String = ""
             Dim RightPath As String = ""
@@ -424,7 +426,7 @@ Public Class InsightRenderLabel
                                             Me.Width + 1)
                 ElseIf Me.RightBorder <> BorderTypeEnum.None Then
                     TopPath = String.Format("M1,0 L{0},0",
-                                            Me.Width + 1)
+                                            Me.Width + 2)
                 Else
                     TopPath = String.Format("M1,0 L{0},0",
                                             Me.Width)
@@ -445,7 +447,7 @@ Public Class InsightRenderLabel
                 ElseIf Me.RightBorder <> BorderTypeEnum.None Then
                     BottomPath = String.Format("M1,{0} L{1},{0}",
                                                 Me.Height + 2,
-                                                Me.Width + 1)
+                                                Me.Width + 2)
                 Else
                     BottomPath = String.Format("M1,{0} L{1},{0}",
                                                 Me.Height + 2,
@@ -464,7 +466,7 @@ Public Class InsightRenderLabel
                                              Me.Height + 1)
                 ElseIf Me.BottomBorder <> BorderTypeEnum.None Then
                     LeftPath = String.Format("M0,1 L0,{0}",
-                                             Me.Height + 1)
+                                             Me.Height + 2)
                 Else
                     LeftPath = String.Format("M0,1 L0,{0}",
                                              Me.Height)
@@ -485,7 +487,7 @@ Public Class InsightRenderLabel
                 ElseIf Me.BottomBorder <> BorderTypeEnum.None Then
                     RightPath = String.Format("M{0},1 L{0},{1}",
                                               Me.Width + 2,
-                                              Me.Height + 1)
+                                              Me.Height + 2)
                 Else
                     RightPath = String.Format("M{0},1 L{0},{1}",
                                               Me.Width + 2,
