@@ -346,9 +346,8 @@ Public Class InsightReport
     End Sub
 
     ''' <summary>
-    ''' Copies a report design. SetDefaults runs after the base copy, so SQL, Connection,
-    ''' SectionPerRecord, IncludeReportName and any value not copied below stay at their
-    ''' defaults.
+    ''' Copies a report design. SetDefaults runs after the base copy, so any value not copied
+    ''' below stays at its default.
     ''' </summary>
     Public Sub New(ReportDesign As InsightReport)
         MyBase.New(ReportDesign)
@@ -368,6 +367,10 @@ Public Class InsightReport
 
         EvaluateClassInstance = ReportDesign.EvaluateClassInstance
         PublishDocumentKey = ReportDesign.PublishDocumentKey
+        SectionPerRecord = ReportDesign.SectionPerRecord
+        SQL = ReportDesign.SQL
+        Connection = ReportDesign.Connection
+        IncludeReportName = ReportDesign.IncludeReportName
 
         ' Template header and footer sub areas are added as the same objects, not copies, so
         ' changes to them also show in the template. They are appended after whatever the page
