@@ -365,7 +365,7 @@ Public MustInherit Class InsightReportBase
     ''' <summary>
     ''' Returns the report that owns this design. A report returns itself. A template returns
     ''' its Parent, or itself when it has none. A sub report follows Parent links up to the
-    ''' first report.
+    ''' first report or template, and returns that one's primary report.
     ''' </summary>
     Public Function PrimaryReport() As InsightReportShared
         If isReport() Then
@@ -378,12 +378,12 @@ Public MustInherit Class InsightReportBase
             End If
         Else
             Dim SubReportParent As InsightReportBase = asSubReport.Parent
-            ' If the chain ends without reaching a report, SubReportParent becomes Nothing and
-            ' the isReport call throws NullReferenceException.
-            While Not SubReportParent.isReport
+            ' If the chain ends without reaching a report or template, SubReportParent becomes
+            ' Nothing and the isReportOrTemplate call throws NullReferenceException.
+            While Not SubReportParent.isReportOrTemplate
                 SubReportParent = SubReportParent.Parent
             End While
-            Return SubReportParent
+            Return SubReportParent.PrimaryReport()
         End If
     End Function
 
