@@ -214,7 +214,7 @@ Partial Public Class DiaryViewModel
 
             Dim tmSpan As TimeSpan
             tmSpan = value - AppointmentStartUTC
-            Duration = tmSpan.Hours * 60 + tmSpan.Minutes
+            Duration = tmSpan.Days * 1440 + tmSpan.Hours * 60 + tmSpan.Minutes
             RaisePropertyChanged("AppointmentEndUTC")
             ParentCollection.ParentViewModel.Modified = True
 

@@ -145,8 +145,8 @@ Public Class DiaryVariationViewModel
     End Property
 
     ''' <summary>
-    ''' Only the Hours and Minutes parts of the span are kept, so days and seconds are dropped;
-    ''' an end 1h30 after the start sets Duration to 90, and an end 25 hours later sets only 60.
+    ''' The Days, Hours and Minutes parts of the span are kept, so only seconds are dropped;
+    ''' an end 1h30 after the start sets Duration to 90, and an end 25 hours later sets 1500.
     ''' </summary>
     Public Property EndDateTime() As Date
         Get
@@ -154,7 +154,7 @@ Public Class DiaryVariationViewModel
         End Get
         Set(value As Date)
             Dim span As TimeSpan = value - StartDateTime
-            Duration = span.Hours * 60 + span.Minutes
+            Duration = span.Days * 1440 + span.Hours * 60 + span.Minutes
             RaisePropertyChanged("StartDateTime")
         End Set
     End Property
