@@ -194,12 +194,12 @@ Public Class EventDelegateExtraViewModelCollection
 
         Dim Reply As New ServerReplyContext
         Dim EventDelegateExtraProxy_5 As New EventDelegateExtraProxy
-        ' Items whose lookup view model asks for property changes go to the sync update in full;
-        ' only the other deleted items go to the delete list, so no item is sent to both.
+        ' Kept items whose lookup view model asks for property changes go to the sync update in
+        ' full; deleted items go to the delete list, so no item is sent to both.
         Dim UpdateDeleteModelList As New List(Of syncEventDelegateExtraModel)
         Dim DeleteList As New List(Of Guid)
         For Each item In vmList.Where(Function(x) x.ItemModelBase Is Nothing = False AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
-            If item.LKEventDelegateExtraViewModel Is Nothing = False AndAlso item.LKEventDelegateExtraViewModel.ModifyProperties Then
+            If item.LKEventDelegateExtraViewModel Is Nothing = False AndAlso item.LKEventDelegateExtraViewModel.ModifyProperties AndAlso Not item.ItemModelBase.IsDeleted Then
                 Dim newDeleteModel As New syncEventDelegateExtraModel
                 With newDeleteModel
                     .EventDelegateExtra = item.EventDelegateExtra
