@@ -503,11 +503,14 @@ Public MustInherit Class LKBaseViewModelCollection
     ''' <remarks>This param is used to show or hide the filter on the filter on/off buttons. </remarks>
     Private Sub LookupCommandExecute(ByVal Param As String) Implements ILKBaseViewModelCollection.LookupCommandExecute
         Select Case Param
-            Case "FilterOn", "FilterOff"
-                ' Both params toggle On and Off together. Set as opposites, the two flags stay
-                ' opposite after every toggle.
-                ShowAdditionalFilterOff = Not ShowAdditionalFilterOff
-                ShowAdditionalFilterOn = Not ShowAdditionalFilterOn
+            Case "FilterOn"
+                ' FilterOn switches the additional filters on, so the Off button shows and the On
+                ' button hides; FilterOff does the reverse.
+                ShowAdditionalFilterOff = True
+                ShowAdditionalFilterOn = False
+            Case "FilterOff"
+                ShowAdditionalFilterOff = False
+                ShowAdditionalFilterOn = True
         End Select
     End Sub
 
