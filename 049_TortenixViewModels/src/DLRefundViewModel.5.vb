@@ -270,13 +270,14 @@ Partial Public Class DLRefundViewModel
                     ' AuthorisedBy_* getter reads this property, so the user list is scanned
                     ' only when the ID changes or nothing is cached yet.
                     If m_AuthorisedBy_UserLK Is Nothing OrElse m_AuthorisedBy_UserLK.ID <> AuthorisedBy Then
+                        m_AuthorisedBy_UserLK = Nothing
                         If ParentCollection IsNot Nothing Then
                             Dim lkUser As LKUserViewModel
                             ' Whenever the item has a parent collection, the collection's
                             ' UserLK list is searched instead of the item's own. The first
                             ' entry with a matching ID wins, so with duplicate IDs later
-                            ' entries are never used. If none matches and nothing was cached,
-                            ' the getter returns Nothing.
+                            ' entries are never used. If none matches, the getter returns
+                            ' Nothing.
                             For Each lkUser In ParentCollection.UserLK
                                 If lkUser.ID = AuthorisedBy Then
                                     m_AuthorisedBy_UserLK = lkUser
