@@ -8,9 +8,14 @@ Partial Public Class DLReceiptViewModel
     Public Property Debtor_DebtorLK As LKDebtorViewModel
         Get
             If Debtor <> Guid.Empty AndAlso (m_Debtor_DebtorLK Is Nothing OrElse m_Debtor_DebtorLK.ID <> Debtor) Then
-                ' Loaded in the background; the record for a new key shows on a later read.
+                ' Loaded in the background; the record for a new key shows on a later read. Any
+                ' exception the load throws is caught and shown as an error message.
                 Task.Run(Async Function() As Task
-                             Await EnsureDebtor_DebtorLKLoaded()
+                             Try
+                                 Await EnsureDebtor_DebtorLKLoaded()
+                             Catch ex As Exception
+                                 BaseViewModel.DisplayErrorMessage("Lookup Debtor", ex)
+                             End Try
                          End Function)
             End If
             Return m_Debtor_DebtorLK
