@@ -773,7 +773,12 @@ Public Class DataImportViewModel
                 If ImportSpreadSheets.Count = 0 Then Return MyBase.ProcessCommand(Param)
                 CrossRefVisible = True
                 Task.Run(Async Function()
-                             Await CrossRefData()
+                             Try
+                                 Await CrossRefData()
+                             Catch ex As Exception
+                                 BaseViewModel.DisplayErrorMessage("Cross Reference Failed", ex)
+                                 RaisePropertyChanged(NameOf(NextVisible))
+                             End Try
                              RaisePropertyChanged("ImportSpreadSheetProgressMessages")
                          End Function)
 
@@ -782,7 +787,12 @@ Public Class DataImportViewModel
                 If ImportSpreadSheets.Count = 0 Then Return MyBase.ProcessCommand(Param)
                 CommitVisible = True
                 Task.Run(Async Function()
-                             Await CommitData()
+                             Try
+                                 Await CommitData()
+                             Catch ex As Exception
+                                 BaseViewModel.DisplayErrorMessage("Commit Failed", ex)
+                                 RaisePropertyChanged(NameOf(NextVisible))
+                             End Try
                              RaisePropertyChanged("ImportSpreadSheetProgressMessages")
                              RaisePropertyChanged(NameOf(PrevVisible))
                          End Function)
