@@ -512,7 +512,7 @@ Public Class InstrumentWB
               RelationshipType = rprc.ModelList(0).RelationshipType
             End If
           End If
-          If RelationshipType = Guid.Empty Then
+          If RelationshipType = Guid.Empty AndAlso Relationship <> "" Then
             RelationshipType = Guid.NewGuid
             Dim ptx As New ImportRelationshipType
             ptx.RelationshipType = RelationshipType
@@ -902,8 +902,9 @@ Public Class InstrumentWB
               im.MedicalNotes = u.MedicalNotes
               im.ContactModel = Nothing
               ' For status X no parent is resolved in CrossRef, so these two ids stay Guid.Empty.
+              ' A row with no relationship leaves the relationship type unset.
               im.Contact1ID = u.ParentID
-              im.Contact1RelationshipType = u.RelationshipType
+              If u.RelationshipType <> Guid.Empty Then im.Contact1RelationshipType = u.RelationshipType
               Dim rcf = Await rp.UpdatePupilAsync(im, False)
               If Not rcf.Success Then ErrorAction("Commit failed " + rcf.ErrorContext.Message) : Return False
               If u.PupilSchoolID <> Guid.Empty Then

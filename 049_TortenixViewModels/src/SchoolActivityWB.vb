@@ -1102,7 +1102,8 @@ SkipRemission:
                             ProgressAction(0, -1, "")
                             ' Each pupil is written first as a contact, then as a pupil row with
                             ' the same ID. The pupil row links to the parent as Contact1 with the
-                            ' relationship type.
+                            ' relationship type. A row with no relationship leaves the relationship
+                            ' type unset.
                             Dim ContactModel As New ContactModel
                             ContactModel.ContactID = PupilIL.PupilID
                             ContactModel.Individual = True
@@ -1127,7 +1128,7 @@ SkipRemission:
                             PupilModel.MedicalNotes = PupilIL.MedicalNotes
                             PupilModel.ContactModel = Nothing
                             PupilModel.Contact1ID = PupilIL.ParentID
-                            PupilModel.Contact1RelationshipType = PupilIL.RelationshipType
+                            If PupilIL.RelationshipType <> Guid.Empty Then PupilModel.Contact1RelationshipType = PupilIL.RelationshipType
                             Dim PupilContext As ServerReplyContext = Await PupilProxy.UpdatePupilAsync(PupilModel, False)
                             If Not PupilContext.Success Then
                                 ErrorAction("Commit failed " & PupilContext.ErrorContext.Message)

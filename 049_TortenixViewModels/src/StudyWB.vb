@@ -394,7 +394,7 @@ Public Class StudyWB
                     End If
                 End If
 
-                If Me.RelationshipType = Guid.Empty Then
+                If Me.RelationshipType = Guid.Empty AndAlso Me.Relationship <> "" Then
                     'create a new entry in Relationship Types 
                     Me.RelationshipType = Guid.NewGuid()
                     Dim dp As New ImportRelationshipType
@@ -833,9 +833,10 @@ Public Class StudyWB
                             pupm.MedicalNotes = pp.MedicalNotes
                             pupm.ContactModel = Nothing
                             ' The parent becomes the pupil's first contact, with the
-                            ' relationship type resolved for this row.
+                            ' relationship type resolved for this row. A row with no relationship
+                            ' leaves the relationship type unset.
                             pupm.Contact1ID = pp.ParentID
-                            pupm.Contact1RelationshipType = pp.RelationshipType
+                            If pp.RelationshipType <> Guid.Empty Then pupm.Contact1RelationshipType = pp.RelationshipType
                             Dim lrcp = Await dp.UpdatePupilAsync(pupm, False)
                             If Not lrcp.Success Then
                                 ErrorAction("Commit failed " & lrcp.ErrorContext.Message)
