@@ -647,7 +647,7 @@ Public Class InstrumentWB
             End If
             If rpyc.ModelList.Count > 0 Then
               Package = rpyc.ModelList(0).Package
-              InvoiceTransID = rpyc.ModelList(0).InvoiceTransID
+              InvoiceTransID = rpyc.ModelList(0).InvoiceTransID.GetValueOrDefault
             End If
           End If
           If Package = Guid.Empty Then
@@ -662,12 +662,13 @@ Public Class InstrumentWB
           End If
 
 
-          ' An invoice is queued only when the package has none. Its id is written back onto the
-          ' package so later rows for this pupil share the same invoice. Commit adds this row's
-          ' line to it.
+          ' An invoice is queued only when the package has none. Its id is written back onto a
+          ' queued package so later rows for this pupil share the same invoice. A package found
+          ' on the server is not queued, so each row for that pupil gets an invoice of its own.
+          ' Commit adds this row's line to it.
           If InvoiceTransID = Guid.Empty Then
             InvoiceTransID = Guid.NewGuid
-            pay.InvoiceTransID = InvoiceTransID
+            If pay IsNot Nothing Then pay.InvoiceTransID = InvoiceTransID
             Dim invi As New ImportInvoice
             invi.TransID = InvoiceTransID
             invi.InvoiceHeading = "Annual Fees"

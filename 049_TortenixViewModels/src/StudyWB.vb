@@ -564,7 +564,7 @@ Public Class StudyWB
 
                         If lrcr.ModelList.Count > 0 Then
                             Me.Package = lrcr.ModelList(0).Package
-                            Me.InvoiceTransID = lrcr.ModelList(0).InvoiceTransID
+                            Me.InvoiceTransID = lrcr.ModelList(0).InvoiceTransID.GetValueOrDefault
                         End If
 
                     End If
@@ -591,7 +591,10 @@ Public Class StudyWB
                     If Me.InvoiceTransID = Guid.Empty Then
                         'There is not an existing invoice
                         Me.InvoiceTransID = Guid.NewGuid()
-                        CType(fpcr, ImportPackage).InvoiceTransID = Me.InvoiceTransID
+                        ' A package found on the server is not queued, so a header made for one
+                        ' that has none is not written onto it: each row for that pupil gets an
+                        ' invoice of its own.
+                        If fpcr IsNot Nothing Then CType(fpcr, ImportPackage).InvoiceTransID = Me.InvoiceTransID
 
                         'Add Invoice header
                         Dim dp As New ImportInvoice
