@@ -504,7 +504,7 @@ Public Class InstrumentWB
                 Me.ResourceGroup = Guid.NewGuid
                 ' A new group stores ActivityRate and ResourceCategory from the steps above, so
                 ' the charge and category must be resolved before this point. With no ChargeName,
-                ' the group's ActivityRate is Guid.Empty.
+                ' the group's ActivityRate is Guid.Empty and the group is saved without a charge.
                 Dim NewResourceGroup As New ImportResourceGroup With {.ResourceGroup = Me.ResourceGroup, .LedgerCode = Parent.LedgerCode,
                                                                       .ActivityRate = Me.ActivityRate, .ResourceCategory = Me.ResourceCategory,
                                                                       .ResourceGroupDsc = Me.InstrumentGroup, .VATCode = Parent.VatCode}
@@ -788,9 +788,9 @@ Public Class InstrumentWB
 
         Dim Message As String = XperiosLanguage.GetLanguageString("CommitFailed_Label", "Commit failed") & " "
 
-        ' Records are written in dependency order. Categories go before the groups that carry
-        ' their IDs, and groups before types. Parent contacts go before the debtors, bookers and
-        ' pupils that reuse or point at their IDs, and debtors go before invoices.
+        ' Records are written in dependency order. Categories and charges go before the groups
+        ' that carry their IDs, and groups before types. Parent contacts go before the debtors,
+        ' bookers and pupils that reuse or point at their IDs, and debtors go before invoices.
         Dim ResourceCategories As List(Of IImportLinkedList) = Nothing
         If Parent.LinkModels.ContainsKey("ResourceCategory") Then
             ResourceCategories = Parent.LinkModels("ResourceCategory")
@@ -809,6 +809,23 @@ Public Class InstrumentWB
             End Using
         End If
 
+        Dim ActivityRates As List(Of IImportLinkedList) = Nothing
+        If Parent.LinkModels.ContainsKey("ActivityRate") Then
+            ActivityRates = Parent.LinkModels("ActivityRate")
+            Using pp As New ActivityRateProxy
+                ProgressAction.Invoke(ActivityRates.Count, 0, "Charges")
+                For Each en As ImportActivityRate In ActivityRates
+                    ProgressAction.Invoke(0, -1, "")
+                    Dim item As New ActivityRateModel With {.ActivityRate = en.ActivityRate, .ActivityRateDsc = en.ActivityRateDsc, .ActivityRateChargeBasis = "P", .ActivityRateType = "H"}
+                    Dim l = Await pp.UpdateActivityRateModelAsync(item)
+                    If Not l.Success Then
+                        ErrorAction.Invoke(Message & l.ErrorContext.Message)
+                        Return False
+                    End If
+                Next
+            End Using
+        End If
+
         Dim ResourceGroups As List(Of IImportLinkedList) = Nothing
         If Parent.LinkModels.ContainsKey("ResourceGroup") Then
             ResourceGroups = Parent.LinkModels("ResourceGroup")
@@ -819,6 +836,7 @@ Public Class InstrumentWB
                     ' Ledger and VAT codes come from Parent at commit time, not from the import
                     ' record.
                     Dim item As New ResourceGroupModel With {.ResourceGroup = en.ResourceGroup, .ResourceCategory = en.ResourceCategory, .ResourceGroupDsc = en.ResourceGroupDsc, .LedgerCode = Parent.LedgerCode, .VATCode = Parent.VatCode}
+                    If en.ActivityRate <> Guid.Empty Then item.ActivityRate = en.ActivityRate
                     Dim l = Await pp.UpdateResourceGroupModelAsync(item)
                     If Not l.Success Then
                         ErrorAction.Invoke(Message & l.ErrorContext.Message)
@@ -844,23 +862,6 @@ Public Class InstrumentWB
                         sList.Add(item)
                     Next
                     Dim l = Await pp.UpdateResourceTypeModelListAsync(sList)
-                    If Not l.Success Then
-                        ErrorAction.Invoke(Message & l.ErrorContext.Message)
-                        Return False
-                    End If
-                Next
-            End Using
-        End If
-
-        Dim ActivityRates As List(Of IImportLinkedList) = Nothing
-        If Parent.LinkModels.ContainsKey("ActivityRate") Then
-            ActivityRates = Parent.LinkModels("ActivityRate")
-            Using pp As New ActivityRateProxy
-                ProgressAction.Invoke(ActivityRates.Count, 0, "Charges")
-                For Each en As ImportActivityRate In ActivityRates
-                    ProgressAction.Invoke(0, -1, "")
-                    Dim item As New ActivityRateModel With {.ActivityRate = en.ActivityRate, .ActivityRateDsc = en.ActivityRateDsc, .ActivityRateChargeBasis = "P", .ActivityRateType = "H"}
-                    Dim l = Await pp.UpdateActivityRateModelAsync(item)
                     If Not l.Success Then
                         ErrorAction.Invoke(Message & l.ErrorContext.Message)
                         Return False
