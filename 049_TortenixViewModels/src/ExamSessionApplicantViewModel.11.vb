@@ -118,7 +118,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If Bootstrapper.isDesignMode Then
                 Booker_ContactCategory = 1
             Else
-                Booker_ContactCategory = Me.Booker_ContactLK?.ContactCategory
+                Booker_ContactCategory = If(Me.Booker_ContactLK?.ContactCategory, 0)
             End If
         End Get
     End Property
@@ -298,7 +298,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If Bootstrapper.isDesignMode Then
                 Booker_Longitude = 1
             Else
-                Booker_Longitude = Me.Booker_ContactLK?.Longitude
+                Booker_Longitude = If(Me.Booker_ContactLK?.Longitude, 0.0F)
             End If
         End Get
     End Property
@@ -344,7 +344,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If Bootstrapper.isDesignMode Then
                 Booker_Latitude = 1
             Else
-                Booker_Latitude = Me.Booker_ContactLK?.Latitude
+                Booker_Latitude = If(Me.Booker_ContactLK?.Latitude, 0.0F)
             End If
         End Get
     End Property
@@ -390,7 +390,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If Bootstrapper.isDesignMode Then
                 Booker_BlockAllCommunication = False
             Else
-                Booker_BlockAllCommunication = Me.Booker_ContactLK?.BlockAllCommunication
+                Booker_BlockAllCommunication = If(Me.Booker_ContactLK?.BlockAllCommunication, False)
             End If
         End Get
     End Property
@@ -477,7 +477,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If Bootstrapper.isDesignMode Then
                 Booker_Archive = False
             Else
-                Booker_Archive = Me.Booker_ContactLK?.Archive
+                Booker_Archive = If(Me.Booker_ContactLK?.Archive, False)
             End If
         End Get
     End Property
@@ -691,7 +691,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If Bootstrapper.isDesignMode Then
                 InvoiceTransID_TransNo = 1
             Else
-                InvoiceTransID_TransNo = Me.InvoiceTransID_DLInvoiceLK?.TransNo
+                InvoiceTransID_TransNo = If(Me.InvoiceTransID_DLInvoiceLK?.TransNo, 0)
             End If
         End Get
     End Property
@@ -736,7 +736,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If Bootstrapper.isDesignMode Then
                 InvoiceTransID_TransDate = CDate("01-Jan-2000")
             Else
-                InvoiceTransID_TransDate = Me.InvoiceTransID_DLInvoiceLK?.TransDate
+                InvoiceTransID_TransDate = If(Me.InvoiceTransID_DLInvoiceLK?.TransDate, Date.MinValue)
             End If
         End Get
 
@@ -799,7 +799,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If Bootstrapper.isDesignMode Then
                 InvoiceTransID_Debtor = Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                InvoiceTransID_Debtor = Me.InvoiceTransID_DLInvoiceLK?.Debtor
+                InvoiceTransID_Debtor = If(Me.InvoiceTransID_DLInvoiceLK?.Debtor, Guid.Empty)
             End If
         End Get
 
@@ -841,7 +841,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If Bootstrapper.isDesignMode Then
                 InvoiceTransID_TransValue = Decimal.One
             Else
-                InvoiceTransID_TransValue = Me.InvoiceTransID_DLInvoiceLK?.TransValue
+                InvoiceTransID_TransValue = If(Me.InvoiceTransID_DLInvoiceLK?.TransValue, 0D)
             End If
         End Get
 
@@ -901,7 +901,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If Bootstrapper.isDesignMode Then
                 InvoiceTransID_PaidValue = Decimal.One
             Else
-                InvoiceTransID_PaidValue = Me.InvoiceTransID_DLInvoiceLK?.PaidValue
+                InvoiceTransID_PaidValue = If(Me.InvoiceTransID_DLInvoiceLK?.PaidValue, 0D)
             End If
         End Get
 
