@@ -89,10 +89,9 @@ Public Class ExamSessionSubjectViewModelCollection
 #Region "Public Properties"
 
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
-    ' ID must match an item in vmList; otherwise FirstOrDefault yields Nothing and the call
-    ' throws.
+    ' An ID that no item in vmList has refreshes nothing.
     CType((From List In Me.vmList
-           Where List.ID = ID).FirstOrDefault, ExamSessionSubjectViewModel).RaisePropertyChanged("")
+           Where List.ID = ID).FirstOrDefault, ExamSessionSubjectViewModel)?.RaisePropertyChanged("")
   End Sub
 
   Public Sub IncrementUpdateStages()
