@@ -113,8 +113,8 @@ Partial Public Class HireViewModel
         Return False
       End If
 
-      ' Under Option Strict Off a null result becomes False for this Boolean property.
-      Return AdditionalInformationForm_TortenixFormLK?.Archive
+      ' A missing form reads as False.
+      Return If(AdditionalInformationForm_TortenixFormLK?.Archive, False)
     End Get
   End Property
 
@@ -291,9 +291,8 @@ Partial Public Class HireViewModel
         Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
       End If
 
-      ' A missing resource group gives Nothing, which converts to the default Guid value rather
-      ' than staying null.
-      Return ResourceGroup_ResourceGroupLK?.ResourceCategory
+      ' A missing resource group gives the empty Guid.
+      Return If(ResourceGroup_ResourceGroupLK?.ResourceCategory, Guid.Empty)
     End Get
   End Property
 
@@ -338,7 +337,7 @@ Partial Public Class HireViewModel
         Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
       End If
 
-      Return ResourceGroup_ResourceGroupLK?.VATCode
+      Return If(ResourceGroup_ResourceGroupLK?.VATCode, Guid.Empty)
     End Get
   End Property
 
@@ -382,7 +381,7 @@ Partial Public Class HireViewModel
         Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
       End If
 
-      Return ResourceGroup_ResourceGroupLK?.LedgerCode
+      Return If(ResourceGroup_ResourceGroupLK?.LedgerCode, Guid.Empty)
     End Get
   End Property
 
@@ -523,9 +522,8 @@ Partial Public Class HireViewModel
         Return False
       End If
 
-      ' The property is Boolean, so a missing resource group turns the null result into False
-      ' under Option Strict Off.
-      Return ResourceGroup_ResourceGroupLK?.Archive
+      ' A missing resource group reads as False.
+      Return If(ResourceGroup_ResourceGroupLK?.Archive, False)
     End Get
   End Property
 

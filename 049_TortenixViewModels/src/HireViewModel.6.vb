@@ -517,7 +517,7 @@ Partial Public Class HireViewModel
     Get
       If Bootstrapper.isDesignMode Then Return _
       False
-      Return HirerID_ContactLK?.Individual
+      Return If(HirerID_ContactLK?.Individual, False)
     End Get
   End Property
 
