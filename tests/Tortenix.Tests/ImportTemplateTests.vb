@@ -8,7 +8,9 @@ Imports Xunit
 ' stops with "Can't find column" where a heading is missing. So each template the program hands out
 ' for filling (SaveTemplateFile of DataImportViewModel, DatabaseManagerViewModel and
 ' AddPupilManagerViewModel copies it out of 013's resources) carries the name and version the reader
-' checks and a heading for each such column, in the type's order.
+' checks and a heading for each such column, in the type's order. A V5 sheet row's parent (049's
+' workbooks, e.g. StudyWB's cross reference) is first matched against the parents that earlier rows
+' queued (ImportParent.FindMatch).
 Public Class ImportTemplateTests
 
     <Fact>
@@ -32,6 +34,13 @@ Public Class ImportTemplateTests
             Assert.Equal("V1.1", CStr(Sh.Rows(0).Cells(2).Value))
             Assert.Equal(Columns.Select(Function(p) p.Name), Sh.Rows(3).Cells.Select(Function(c) CStr(c.Value)))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub ARowWithNoParentFirstNameMatchesAQueuedParentKnownByAnInitial()
+        Dim Queued As New Tortenix.ViewModels.ImportParent With {.Title = "Mrs", .FirstName = "J", .LastName = "Smith", .PrivateEmail = "smith@example.org"}
+
+        Assert.True(Queued.FindMatch("Mrs", "", "Smith", "", "smith@example.org", "", ""))
     End Sub
 
 End Class

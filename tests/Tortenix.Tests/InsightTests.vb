@@ -4,6 +4,7 @@ Imports Tortenix.Insight
 ''' <summary>
 ''' V4 Insight (046): reading a delimited text file as a data source. The text parser samples the
 ''' lines to type each column, then loads every line; quoted values keep their delimiters.
+''' V5's report (049): the sub-report that a run makes for a parent row from the sub-report's design.
 ''' </summary>
 Public Class InsightTests
 
@@ -33,6 +34,20 @@ Public Class InsightTests
         Finally
             IO.File.Delete(FileName)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub V5SubReportMadeForAParentRowKeepsItsDesignsLinkHeightAndDisplayIfNoData()
+        Dim Design As New Tortenix.ViewModels.InsightReport(New Tortenix.ViewModels.InsightDocumentReportViewModel(Nothing))
+        Dim Lessons As New Tortenix.ViewModels.InsightSubReport(Design) With {.Name = "Lessons", .LinkFilter = "PupilID = {PupilID}", .PageHeight = 120, .DisplayIfNoData = True}
+
+        ' As the run makes it (InsightDocumentReportViewModel.EvaluateAreaFields); it then takes the
+        ' design's place, so the next parent row's child rows are selected by its link filter.
+        Dim Made As New Tortenix.ViewModels.InsightSubReport(Design, Lessons)
+
+        Assert.Equal("PupilID = {PupilID}", Made.LinkFilter)
+        Assert.Equal(120S, Made.PageHeight)
+        Assert.True(Made.DisplayIfNoData)
     End Sub
 
 End Class

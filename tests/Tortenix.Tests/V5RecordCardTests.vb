@@ -7,7 +7,8 @@ Imports Xunit
 
 ' V5's record card for an area (049), on 043's record-card base: a model loaded into the card and
 ' its description changed there; the configuration card's email template tick box; and V5's menu
-' (049's Menu.xml), which names the record cards.
+' (049's Menu.xml), which names the record cards. Also rows of V5's lists as the program runs them
+' (not as the designer shows them): a diary entry's end set, and an exam application's fields read.
 ' The menu is MenuManager's shared state, which the Xperios console's tests also load.
 <Collection("LocalDatabase")>
 Public Class V5RecordCardTests
@@ -53,6 +54,40 @@ Public Class V5RecordCardTests
 
         Assert.Equal(Template, Model.EmailTemplateRefundSuccess)
         Assert.True(Card.EmailTemplateRefundSuccess_IsChecked)
+    End Sub
+
+    ''' <summary>Runs Check as the program runs, not as the designer shows the view models.</summary>
+    Private Shared Sub AtRun(Check As Action)
+        Dim WasDesignMode = Bootstrapper.IsDesignMode
+        Bootstrapper.IsDesignMode = False
+        Try
+            Check()
+        Finally
+            Bootstrapper.IsDesignMode = WasDesignMode
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ADiaryEntryEndingTheNextDayLastsItsWholeDays()
+        AtRun(Sub()
+                  Dim Entry As New DiaryViewModel(New DiaryViewModelCollection, True) With {.ItemModel = New DiaryModel With {.StartDateTime = New Date(2025, 3, 10, 9, 0, 0)}}
+
+                  Entry.EndDateTime = New Date(2025, 3, 11, 10, 0, 0)
+
+                  Assert.Equal(1500, Entry.Duration)
+                  Assert.Equal(New Date(2025, 3, 11, 10, 0, 0), Entry.EndDateTime)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AnExamApplicationWithNoDiscountCodeAndNoSessionRowReadsZeroDiscountAndCost()
+        AtRun(Sub()
+                  ' Its lists' session rows not loaded yet, as on a card just opened.
+                  Dim Application As New ExamSessionApplicantViewModel(New ExamSessionApplicantViewModelCollection, True) With {.ItemModel = New Tortenix.Xperios.Models.ExamSessionApplicantModel}
+
+                  Assert.Equal(0D, Application.DiscountCodeID_DiscountCodeValue)
+                  Assert.Equal(0D, Application.ExamSession_Cost)
+              End Sub)
     End Sub
 
     <Fact>
