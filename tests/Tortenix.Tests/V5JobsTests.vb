@@ -14,7 +14,7 @@ Imports Zendevio.Models
 
 ' V5's jobs on the data server's stand-in, started as Startup.Main and V5's winSplash start it (the
 ' WPF windows aside): the user's rights and menu, a card's toolbar Delete, the Event card's Add and
-' mail, the manager's portal parameters card, a contact's association deleted.
+' mail, the manager's portal parameters card, a contact's association deleted, an adjustment cancelled.
 <Collection("LocalDatabase")>
 Public Class V5JobsTests
     Implements IDisposable
@@ -286,6 +286,31 @@ Public Class V5JobsTests
         Stored(Await Associations.UpdateListAsync())
 
         Assert.Null((Await New ContactAssociationProxy().ContactAssociationLookupItemAsync(Association.ContactAssociation)).Model)
+        Assert.Empty(Platform.Errors)
+    End Function
+
+    ''' <summary>
+    ''' The finance manager's adjustments, an invoice line list: a line added as "PostAdjustment"
+    ''' adds one (CreateInstance) and saved (UpdateListAsync) stands in the local cache; marked
+    ''' deleted as "CancelAdjustment" marks it and saved again, it leaves the cache as well as the
+    ''' server.
+    ''' </summary>
+    <Fact>
+    Public Async Function CancelledAdjustmentLineLeavesTheLocalCache() As Task
+        Await StartAsync("Contact")
+        Dim Lines As New DLInvoiceLineViewModelCollection
+        Dim Line As New DLInvoiceLineViewModel(Lines, True, Nothing, Nothing)
+        Assert.True(Line.CreateInstance(Of DLInvoiceLineModel)())
+        Line.TransID = Guid.NewGuid
+        Line.Status = "P"
+        Line.Narrative = "Credit for a missed lesson"
+        Stored(Await Lines.UpdateListAsync())
+        Assert.NotNull((Await New DLInvoiceLineProxy().DLInvoiceLineLookupItemAsync(Line.TransLineID)).Model)
+
+        Line.ObjectState = DataEnums.ObjectStateEnum.Deleted
+        Stored(Await Lines.UpdateListAsync())
+
+        Assert.Null((Await New DLInvoiceLineProxy().DLInvoiceLineLookupItemAsync(Line.TransLineID)).Model)
         Assert.Empty(Platform.Errors)
     End Function
 
