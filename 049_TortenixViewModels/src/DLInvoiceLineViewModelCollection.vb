@@ -904,7 +904,7 @@ Public Class DLInvoiceLineViewModelCollection
             vmList.Clear()
 
             For Each item As LKDLInvoiceLineModel In ServerReply.ModelList
-                Dim ViewModel As New DLInvoiceLineViewModel(Me, True, Nothing, item)
+                Dim ViewModel As New DLInvoiceLineViewModel(Me, True, Nothing, New LKDLInvoiceLineViewModel With {.LKDLInvoiceLineModel = item})
             Next
             ' Unlike LoadList, this sets the selection after a successful reply even when no lines
             ' came back.
