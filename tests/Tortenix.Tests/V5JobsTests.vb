@@ -306,6 +306,10 @@ Public Class V5JobsTests
         Line.Narrative = "Credit for a missed lesson"
         Stored(Await Lines.UpdateListAsync())
         Assert.NotNull((Await New DLInvoiceLineProxy().DLInvoiceLineLookupItemAsync(Line.TransLineID)).Model)
+        ' The invoice card lists its lines as its LoadInvoiceLinesAsync does.
+        Dim Listed As New DLInvoiceLineViewModelCollection
+        Stored(Await Listed.GetLookupItems(Line.TransID))
+        Assert.Equal(Line.TransLineID, Listed.vmList.Single().LKDLInvoiceLineViewModel.LKDLInvoiceLineModel.TransLineID)
 
         Line.ObjectState = DataEnums.ObjectStateEnum.Deleted
         Stored(Await Lines.UpdateListAsync())
