@@ -1859,7 +1859,7 @@ CreatePagesAtLevelOne:
 												InsightRenderObject.Fill = DField.Background
 												InsightRenderObject.Stroke = DField.Foreground
 												InsightRenderObject.StrokeThickness = 1
-												InsightRenderObject.Top = Me.Design.TopMargin + vPagePosition + DField.VertOffset
+												InsightRenderObject.Top = Me.Design.TopMargin + vPagePosition + vStartPostion + DField.VertOffset
 												InsightRenderObject.Left = hPagePosition + Me.Design.LeftMargin + DField.HorizOffset
 												InsightRenderObject.RadiusX = CType(DField, RectangleShape).RadiusX
 												InsightRenderObject.RadiusY = CType(DField, RectangleShape).RadiusY
@@ -1867,7 +1867,7 @@ CreatePagesAtLevelOne:
 												' A shape whose bottom is in a later sub area stays
 												' open in ShapeDrawings until that sub area is drawn
 												' or a page break closes it.
-												If Not AreaRow.Name = DField.BottomSubArea Then Me.ShapeDrawings.Add(New ShapeDrawing(DField, InsightRenderObject, vPagePosition + vStartPostion + DField.VertOffset, DField.HorizOffset))
+												If Not AreaRow.Name = DField.BottomSubArea Then Me.ShapeDrawings.Add(New ShapeDrawing(DField, InsightRenderObject, vPagePosition + vStartPostion + DField.VertOffset, hPagePosition + DField.HorizOffset))
 											End If
 										Case ShapeTypeEnum.Line
 											' PropertySetter runs on a clone, so the design
@@ -2016,7 +2016,7 @@ CreatePagesAtLevelOne:
 					If FieldData Is Nothing Then
 						InsightRenderObject.Text = ""
 					Else
-						InsightRenderObject.Text = String.Format("{0:dd-MMM-yy}", FieldData.ToString)
+						InsightRenderObject.Text = String.Format("{0:dd-MMM-yy}", FieldData)
 					End If
 				Else
 					If DField.HeightCanGrow Then

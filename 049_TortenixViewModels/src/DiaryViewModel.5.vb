@@ -56,9 +56,9 @@ Partial Public Class DiaryViewModel
             ' The designer has no lookup to read, so a fixed value is shown.
             If Bootstrapper.isDesignMode Then Return False
 
-            ' When the task result lookup is missing, the null-conditional yields Nothing instead
+            ' When the task result lookup is missing, the null-conditional yields False instead
             ' of throwing.
-            Return TaskResult_TaskResultLK?.Archive
+            Return If(TaskResult_TaskResultLK?.Archive, False)
         End Get
     End Property
     Public ReadOnly Property TaskResult_Archive_Label As String
@@ -142,7 +142,7 @@ Partial Public Class DiaryViewModel
         Get
             If Bootstrapper.isDesignMode Then Return False
 
-            Return TaskResult_TaskResultLK?.AvailableOnline
+            Return If(TaskResult_TaskResultLK?.AvailableOnline, False)
         End Get
     End Property
     Public ReadOnly Property TaskResult_AvailableOnline_Label As String
@@ -199,6 +199,7 @@ Partial Public Class DiaryViewModel
             ' after the key changes. This keeps repeated bindings from scanning the list each
             ' time.
             If m_RegisterKey_RegisterKeyLK Is Nothing OrElse m_RegisterKey_RegisterKeyLK.ID <> RegisterKey Then
+                m_RegisterKey_RegisterKeyLK = Nothing
                 ' Items in a collection share the collection's lookup list; a standalone item uses
                 ' its own RegisterKeyLK.
                 If ParentCollection IsNot Nothing Then
@@ -338,7 +339,7 @@ Partial Public Class DiaryViewModel
         Get
             If Bootstrapper.isDesignMode Then Return False
 
-            Return RegisterKey_RegisterKeyLK?.Present
+            Return If(RegisterKey_RegisterKeyLK?.Present, False)
         End Get
     End Property
     Public ReadOnly Property RegisterKey_Present_Label As String
@@ -376,7 +377,7 @@ Partial Public Class DiaryViewModel
         Get
             If Bootstrapper.isDesignMode Then Return False
 
-            Return RegisterKey_RegisterKeyLK?.Chargeable
+            Return If(RegisterKey_RegisterKeyLK?.Chargeable, False)
         End Get
     End Property
     Public ReadOnly Property RegisterKey_Chargeable_Label As String
@@ -457,7 +458,7 @@ Partial Public Class DiaryViewModel
         Get
             If Bootstrapper.isDesignMode Then Return False
 
-            Return RegisterKey_RegisterKeyLK?.Archive
+            Return If(RegisterKey_RegisterKeyLK?.Archive, False)
         End Get
     End Property
     Public ReadOnly Property RegisterKey_Archive_Label As String
@@ -596,10 +597,10 @@ Partial Public Class DiaryViewModel
             End If
         End Get
         Set(value As Date)
-            ' Duration is rebuilt from only the hours and minutes of the span. Days and seconds
-            ' are dropped: an end 2h30m after the start gives 150, but an end 25h later gives 60.
+            ' Duration is rebuilt from the days, hours and minutes of the span. Seconds are
+            ' dropped: an end 2h30m after the start gives 150, and an end 25h later gives 1500.
             Dim tsSpan As TimeSpan = value - StartDateTime
-            Duration = tsSpan.Hours * 60 + tsSpan.Minutes
+            Duration = tsSpan.Days * 1440 + tsSpan.Hours * 60 + tsSpan.Minutes
             RaisePropertyChanged(NameOf(StartDateTime))
         End Set
     End Property

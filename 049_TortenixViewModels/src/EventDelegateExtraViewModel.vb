@@ -3430,6 +3430,7 @@ Partial Public Class EventDelegateExtraViewModel
 			' The search runs only when the cache is empty or holds another code; VATCode has a
 			' value here because of the first check.
 			If m_VATCode_VATCodeLK Is Nothing OrElse m_VATCode_VATCodeLK.ID <> VATCode Then
+				m_VATCode_VATCodeLK = Nothing
 				If Me.ParentCollection IsNot Nothing Then
 					' Linear search: the first entry whose ID matches is cached.
 					For Each item In Me.ParentCollection.VATCodeLK
@@ -3717,7 +3718,7 @@ Partial Public Class EventDelegateExtraViewModel
 	Public Overrides Async Function LoadLookups() As Task(Of Boolean)
 		Dim Reply As Models.ServerLKModelListReplyContext(Of LKVATCodeModel)
 		' LookupsLoaded is set before the await, so a second call made while the first is waiting
-		' does nothing, and a failed load is not retried.
+		' does nothing; a failed load clears it again so a later call tries once more.
 		If LookupsLoaded = False Then
 			Me.LookupsLoaded = True
 			Dim VATCodeProxy As New VATCodeProxy
@@ -3736,13 +3737,15 @@ Partial Public Class EventDelegateExtraViewModel
 				' On failure an empty list, not Nothing, is stored, so AvailableVATCodeLK returns
 				' an empty list and ticking the VAT box shows a message instead of throwing.
 				VATCodeLK = New List(Of LKVATCodeViewModel)
+				BaseViewModel.DisplayErrorMessage("Lookup VATCode", Reply.ErrorContext, Nothing)
+				Me.LookupsLoaded = False
 			End If
 			Me.RaisePropertyChanged("AvailableVATCodeLK")
 			Me.RaisePropertyChanged("VATCode_DisplayName")
-			Me.RaisePropertyChanged("VATCode_DisplayName")
+			Me.RaisePropertyChanged("VATCode_VATCodeLK")
 		End If
-		' True is returned whether or not the lookup call succeeded.
-		Return True
+		' False is returned when the lookup call failed.
+		Return Me.LookupsLoaded
 	End Function
 
 	Public Async Function EnsureEventExtra_EventExtraLKLoaded() As Task

@@ -82,7 +82,7 @@ Partial Public Class EventPaymentViewModel
   Public ReadOnly Property EventDelegate_EventID As Guid
     Get
       If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Return EventDelegate_EventDelegateLK?.EventID
+      Return If(EventDelegate_EventDelegateLK?.EventID, Guid.Empty)
     End Get
   End Property
 
@@ -130,7 +130,7 @@ Partial Public Class EventPaymentViewModel
   Public ReadOnly Property EventDelegate_PupilID As Guid
     Get
       If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Return EventDelegate_EventDelegateLK?.PupilID
+      Return If(EventDelegate_EventDelegateLK?.PupilID, Guid.Empty)
     End Get
   End Property
 
@@ -166,7 +166,7 @@ Partial Public Class EventPaymentViewModel
   Public ReadOnly Property EventDelegate_Debtor As Guid
     Get
       If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Return EventDelegate_EventDelegateLK?.Debtor
+      Return If(EventDelegate_EventDelegateLK?.Debtor, Guid.Empty)
     End Get
   End Property
 
@@ -202,7 +202,7 @@ Partial Public Class EventPaymentViewModel
   Public ReadOnly Property EventDelegate_Booker As Guid
     Get
       If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Return EventDelegate_EventDelegateLK?.Booker
+      Return If(EventDelegate_EventDelegateLK?.Booker, Guid.Empty)
     End Get
   End Property
 
@@ -313,7 +313,7 @@ Partial Public Class EventPaymentViewModel
     Get
       If Bootstrapper.isDesignMode Then Return CType("01-Jan-2000", Date)
       ' StartDate is not nullable, so a missing lookup gives Date.MinValue here, never Nothing.
-      Return EventDelegate_EventDelegateLK?.StartDate
+      Return If(EventDelegate_EventDelegateLK?.StartDate, Date.MinValue)
     End Get
   End Property
 
@@ -591,7 +591,7 @@ Partial Public Class EventPaymentViewModel
       If Bootstrapper.isDesignMode Then Return CType("01-Jan-2000", Date)
       ' ApplicationDateTime is not nullable, so an unloaded lookup yields Date.MinValue, which
       ' the visibility check treats as empty.
-      Return EventDelegate_EventDelegateLK?.ApplicationDateTime
+      Return If(EventDelegate_EventDelegateLK?.ApplicationDateTime, Date.MinValue)
     End Get
   End Property
 

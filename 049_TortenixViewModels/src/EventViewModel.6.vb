@@ -41,6 +41,7 @@ Partial Public Class EventViewModel
                     ' longer equals ActivitySection. Repeated reads of the section fields below
                     ' then cost one comparison each instead of a scan.
                     If m_ActivitySection_ActivitySectionLK Is Nothing OrElse m_ActivitySection_ActivitySectionLK.ID <> ActivitySection Then
+                        m_ActivitySection_ActivitySectionLK = Nothing
                         For Each _ActivitySectionLK As LKActivitySectionViewModel In ActivitySectionLK
                             Dim lActivitySectionLK = DirectCast(_ActivitySectionLK, LKActivitySectionViewModel)
                             ' The first item with a matching ID wins; any later item with the same
@@ -311,6 +312,7 @@ Partial Public Class EventViewModel
                 Else
                     ' Rescan only when the cache is empty or its ID differs from ActivityLevel.
                     If m_ActivityLevel_ActivityLevelLK Is Nothing OrElse m_ActivityLevel_ActivityLevelLK.ID <> ActivityLevel Then
+                        m_ActivityLevel_ActivityLevelLK = Nothing
                         For Each _ActivityLevelLK As LKActivityLevelViewModel In ActivityLevelLK
                             Dim lActivityLevelLK = DirectCast(_ActivityLevelLK, LKActivityLevelViewModel)
                             If lActivityLevelLK.ID = ActivityLevel Then
@@ -456,6 +458,7 @@ Partial Public Class EventViewModel
                 Return Nothing
             Else
                 If m_ServiceType_ServiceTypeLK Is Nothing OrElse m_ServiceType_ServiceTypeLK.ID <> ServiceType Then
+                    m_ServiceType_ServiceTypeLK = Nothing
                     For Each _ServiceTypeLK As LKServiceTypeViewModel In ServiceTypeLK
                         Dim lServiceTypeLK = DirectCast(_ServiceTypeLK, LKServiceTypeViewModel)
                         If lServiceTypeLK.ID = ServiceType Then

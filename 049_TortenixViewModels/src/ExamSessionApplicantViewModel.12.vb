@@ -304,6 +304,7 @@ Partial Public Class ExamSessionApplicantViewModel
 					' lookup on the next read. The comparison is safe here because DiscountCodeID
 					' has a value.
 					If m_DiscountCodeID_DiscountCodeLK Is Nothing OrElse m_DiscountCodeID_DiscountCodeLK.ID <> Me.DiscountCodeID Then
+						m_DiscountCodeID_DiscountCodeLK = Nothing
 						If ParentCollection IsNot Nothing Then
 							' The parent collection's list is used instead of this record's own
 							' DiscountCodeLK whenever a parent exists. With duplicate IDs the
@@ -497,7 +498,7 @@ Partial Public Class ExamSessionApplicantViewModel
 				If Bootstrapper.isDesignMode Then Return 1
 				' The property is a non-nullable Decimal, so a missing lookup record comes back as
 				' 0 rather than Nothing.
-				Return DiscountCodeID_DiscountCodeLK?.DiscountCodeValue
+				Return If(DiscountCodeID_DiscountCodeLK?.DiscountCodeValue, 0D)
 			End Get
 		End Property
 
@@ -551,7 +552,7 @@ Partial Public Class ExamSessionApplicantViewModel
 				If Bootstrapper.isDesignMode Then Return 1
 				' Returns 0 when there is no lookup record, because the Integer result cannot hold
 				' Nothing.
-				Return DiscountCodeID_DiscountCodeLK?.NoOfUses
+				Return If(DiscountCodeID_DiscountCodeLK?.NoOfUses, 0)
 			End Get
 		End Property
 
@@ -591,7 +592,7 @@ Partial Public Class ExamSessionApplicantViewModel
 	Public ReadOnly Property DiscountCodeID_NoUsed() As Integer
 			Get
 				If Bootstrapper.isDesignMode Then Return 1
-				Return DiscountCodeID_DiscountCodeLK?.NoUsed
+				Return If(DiscountCodeID_DiscountCodeLK?.NoUsed, 0)
 			End Get
 		End Property
 

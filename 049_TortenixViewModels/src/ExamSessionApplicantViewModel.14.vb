@@ -33,6 +33,7 @@ Partial Public Class ExamSessionApplicantViewModel
           ' so duplicate IDs resolve to the earliest entry.
           If .m_InterestSource_InterestSourceLK Is Nothing OrElse
              .m_InterestSource_InterestSourceLK.ID <> .InterestSource Then
+            .m_InterestSource_InterestSourceLK = Nothing
             If .ParentCollection IsNot Nothing Then
               For Each pLK As LKInterestSourceViewModel In .ParentCollection.InterestSourceLK
                 If pLK.ID = .InterestSource Then
@@ -195,6 +196,7 @@ Partial Public Class ExamSessionApplicantViewModel
           ' that ID changes.
           If .m_AdditionalInformationForm_TortenixFormLK Is Nothing OrElse
              .m_AdditionalInformationForm_TortenixFormLK.ID <> .AdditionalInformationForm Then
+            .m_AdditionalInformationForm_TortenixFormLK = Nothing
             If .ParentCollection IsNot Nothing Then
               For Each pLK As LKTortenixFormViewModel In .ParentCollection.TortenixFormLK
                 If pLK.ID = .AdditionalInformationForm Then
@@ -384,6 +386,7 @@ Partial Public Class ExamSessionApplicantViewModel
           ' changes.
           If .m_LeaveReason_LeaveReasonLK Is Nothing OrElse
              .m_LeaveReason_LeaveReasonLK.ID <> .LeaveReason Then
+            .m_LeaveReason_LeaveReasonLK = Nothing
             If .ParentCollection IsNot Nothing Then
               For Each pLK As LKLeaveReasonViewModel In .ParentCollection.LeaveReasonLK
                 If pLK.ID = .LeaveReason Then
@@ -532,6 +535,7 @@ Partial Public Class ExamSessionApplicantViewModel
           ' changes.
           If .m_ExamCentre_ExamBoardCentreLK Is Nothing OrElse
              .m_ExamCentre_ExamBoardCentreLK.ID <> .ExamCentre Then
+            .m_ExamCentre_ExamBoardCentreLK = Nothing
             If .ParentCollection IsNot Nothing Then
               For Each pLK As LKExamBoardCentreViewModel In .ParentCollection.ExamBoardCentreLK
                 If pLK.ID = .ExamCentre Then

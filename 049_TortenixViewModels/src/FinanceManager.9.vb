@@ -62,7 +62,7 @@ Partial Public Class FinanceManager
             .TransTypeAbbr = "RFD"
             .TransValue = 0.00  ' this will be some other transaction which updates the Debtor Account balance
             .CreatedBy = EnsembleViewModel.CurrentUser.ContactModel.ContactID
-            .CreatedByName = String.Concat(EnsembleViewModel.CurrentUser.ContactModel.FirstName, " ", EnsembleViewModel.CurrentUser.ContactModel.FirstName)
+            .CreatedByName = String.Concat(EnsembleViewModel.CurrentUser.ContactModel.FirstName, " ", EnsembleViewModel.CurrentUser.ContactModel.LastName)
             .Narrative1 = DLRefundViewModel.Narrative
             .TransType = 560
             .TransID = DLRefundViewModel.TransID
@@ -141,17 +141,21 @@ Partial Public Class FinanceManager
         Dim ServerReplyContext2 = Await LoadCardSchedule(PostTransactionViewModel.DLInvoiceViewModel)
         If ServerReplyContext2.Success = False Then Return ServerReplyContext2
 
-        ' Runs before PaidValue is increased below, so the total passed is TransValue plus
-        ' PaidValue before this receipt. A returned receipt of 50 changes the schedule by -50,
+        ' Runs before PaidValue is changed below, so the outstanding value passed is TransValue
+        ' less PaidValue before this receipt. A returned receipt of 50 changes the schedule by -50,
         ' allocated from the start of the list.
         ServerReplyContext2 = Await ChangePaymentScheduleAsync(
                                  PostTransactionViewModel.PupilActivityViewModel,
                                  PostTransactionViewModel.DLInvoiceViewModel.CardScheduleViewModelCollection.CurrentListViewModel,
                                  -tr.TransValue.Value,
-                                 PostTransactionViewModel.DLInvoiceViewModel.TransValue + PostTransactionViewModel.DLInvoiceViewModel.PaidValue,
+                                 PostTransactionViewModel.DLInvoiceViewModel.TransValue - PostTransactionViewModel.DLInvoiceViewModel.PaidValue,
                                  FinanceManager.CardScheduleAllocationEnum.AllocateFromStartOfList,
                                  PostTransactionViewModel.PupilActivityViewModel.ActivityDebtor_Email,
                                  PostTransactionViewModel.DebtorEmailName)
+        If ServerReplyContext2.Success = False Then
+          BaseViewModel.DisplayErrorMessage("Card Schedule Update post Returned Receipt", ServerReplyContext2.ErrorContext)
+          Return ServerReplyContext2
+        End If
       End If
       '
       ' re-load associated transactions
@@ -169,7 +173,7 @@ Partial Public Class FinanceManager
           ' listed as -50.
           .TransValue = -DLReceiptViewModel.TransValue
           .CreatedBy = EnsembleViewModel.CurrentUser.ContactModel.ContactID
-          .CreatedByName = String.Concat(EnsembleViewModel.CurrentUser.ContactModel.FirstName, " ", EnsembleViewModel.CurrentUser.ContactModel.FirstName)
+          .CreatedByName = String.Concat(EnsembleViewModel.CurrentUser.ContactModel.FirstName, " ", EnsembleViewModel.CurrentUser.ContactModel.LastName)
           .Narrative1 = DLReceiptViewModel.Narrative
           .TransType = 520
           .TransID = DLReceiptViewModel.TransID
@@ -293,7 +297,7 @@ Partial Public Class FinanceManager
                               PupilActivityViewModel,
                               DLInvoiceViewModel.CardScheduleViewModelCollection.CurrentListViewModel,
                              -TransValue,
-                              DLInvoiceViewModel.TransValue + DLInvoiceViewModel.PaidValue,
+                              DLInvoiceViewModel.TransValue - DLInvoiceViewModel.PaidValue,
                               FinanceManager.CardScheduleAllocationEnum.AllocateAcrossList,
                               DLInvoiceViewModel.Debtor_Email,
                               DLInvoiceViewModel.Debtor_DisplayName)

@@ -303,7 +303,7 @@ Partial Public Class GroupMemberBillingViewModel
             If Bootstrapper.isDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                Return GroupMemberID_GroupMemberLK?.ServiceType
+                Return If(GroupMemberID_GroupMemberLK?.ServiceType, Guid.Empty)
             End If
         End Get
     End Property
@@ -445,7 +445,7 @@ Partial Public Class GroupMemberBillingViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return GroupMemberID_GroupMemberLK?.BlockAllCommunication
+                Return If(GroupMemberID_GroupMemberLK?.BlockAllCommunication, False)
             End If
         End Get
     End Property
@@ -505,9 +505,9 @@ Partial Public Class GroupMemberBillingViewModel
                 If m_AcademicYear_AcademicYearLK Is Nothing OrElse
                    m_AcademicYear_AcademicYearLK.ID <> Me.AcademicYear Then
                     ' Linear search. The first item whose ID equals the key wins, so duplicate IDs
-                    ' resolve to the earliest entry. When nothing matches, the cache keeps its
-                    ' previous value, which may be Nothing or an item for another key, and the
-                    ' search runs again on every read.
+                    ' resolve to the earliest entry. When nothing matches, the cache stays
+                    ' Nothing, and the search runs again on every read.
+                    m_AcademicYear_AcademicYearLK = Nothing
                     If ParentCollection IsNot Nothing Then
                         For Each itm As LKAcademicYearViewModel In ParentCollection.AcademicYearLK
                             If itm.ID = AcademicYear Then
@@ -616,7 +616,7 @@ Partial Public Class GroupMemberBillingViewModel
             If Bootstrapper.isDesignMode Then
                 Return 1
             Else
-                Return Me.AcademicYear_AcademicYearLK?.AcademicYearNo
+                Return If(Me.AcademicYear_AcademicYearLK?.AcademicYearNo, 0)
             End If
         End Get
     End Property
@@ -662,7 +662,7 @@ Partial Public Class GroupMemberBillingViewModel
             If Bootstrapper.isDesignMode Then
                 Return CDate("01-Jan-2000")
             Else
-                Return Me.AcademicYear_AcademicYearLK?.DefaultFirstSession
+                Return If(Me.AcademicYear_AcademicYearLK?.DefaultFirstSession, DateTime.MinValue)
             End If
         End Get
     End Property
@@ -722,7 +722,7 @@ Partial Public Class GroupMemberBillingViewModel
             If Bootstrapper.isDesignMode Then
                 Return 1
             Else
-                Return Me.AcademicYear_AcademicYearLK?.DefaultSessions
+                Return If(Me.AcademicYear_AcademicYearLK?.DefaultSessions, CByte(0))
             End If
         End Get
     End Property
@@ -763,7 +763,7 @@ Partial Public Class GroupMemberBillingViewModel
             If Bootstrapper.isDesignMode Then
                 Return 1
             Else
-                Return Me.AcademicYear_AcademicYearLK?.DefaultMaxSessions
+                Return If(Me.AcademicYear_AcademicYearLK?.DefaultMaxSessions, 0)
             End If
         End Get
     End Property
@@ -809,7 +809,7 @@ Partial Public Class GroupMemberBillingViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             Else
-                Return Me.AcademicYear_AcademicYearLK?.Archive
+                Return If(Me.AcademicYear_AcademicYearLK?.Archive, False)
             End If
         End Get
     End Property

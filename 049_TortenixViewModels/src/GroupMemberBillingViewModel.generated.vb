@@ -294,6 +294,7 @@ Partial Public Class GroupMemberBillingViewModel
           ' The cached entry is reused only while its ID still equals Bursary1. For example, a
           ' cache holding ID 5 while Bursary1 is 7 causes a new search.
           If m_Bursary1_BursaryLK Is Nothing OrElse m_Bursary1_BursaryLK.ID <> Bursary1 Then
+            m_Bursary1_BursaryLK = Nothing
             If ParentCollection IsNot Nothing Then
               ' A linear search where the first entry with a matching ID wins, so a duplicate ID
               ' later in the list is never picked.
@@ -429,6 +430,7 @@ Partial Public Class GroupMemberBillingViewModel
           If ParentCollection IsNot Nothing AndAlso ParentCollection.BursaryLK Is Nothing Then Return Nothing
           If ParentCollection Is Nothing AndAlso BursaryLK Is Nothing Then Return Nothing
           If m_Bursary2_BursaryLK Is Nothing OrElse m_Bursary2_BursaryLK.ID <> Bursary2 Then
+            m_Bursary2_BursaryLK = Nothing
             If ParentCollection IsNot Nothing Then
               For Each lk In ParentCollection.BursaryLK
                 If lk.ID = Bursary2 Then
@@ -553,6 +555,7 @@ Partial Public Class GroupMemberBillingViewModel
           If ParentCollection IsNot Nothing AndAlso ParentCollection.RemissionLK Is Nothing Then Return Nothing
           If ParentCollection Is Nothing AndAlso RemissionLK Is Nothing Then Return Nothing
           If m_Remission_RemissionLK Is Nothing OrElse m_Remission_RemissionLK.ID <> Remission Then
+            m_Remission_RemissionLK = Nothing
             If ParentCollection IsNot Nothing Then
               For Each lk In ParentCollection.RemissionLK
                 If lk.ID = Remission Then

@@ -113,8 +113,8 @@ Partial Public Class HireViewModel
         Return False
       End If
 
-      ' Under Option Strict Off a null result becomes False for this Boolean property.
-      Return AdditionalInformationForm_TortenixFormLK?.Archive
+      ' A missing form reads as False.
+      Return If(AdditionalInformationForm_TortenixFormLK?.Archive, False)
     End Get
   End Property
 
@@ -180,6 +180,7 @@ Partial Public Class HireViewModel
       End If
       ' The cache is only rebuilt when it is empty or its ID no longer matches ResourceGroup.
       If m_ResourceGroup_ResourceGroupLK Is Nothing OrElse m_ResourceGroup_ResourceGroupLK.ID <> ResourceGroup Then
+        m_ResourceGroup_ResourceGroupLK = Nothing
         'Find the reference object in the LK list
         If ParentCollection IsNot Nothing Then
           For Each item As LKResourceGroupViewModel In ParentCollection.ResourceGroupLK
@@ -290,9 +291,8 @@ Partial Public Class HireViewModel
         Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
       End If
 
-      ' A missing resource group gives Nothing, which converts to the default Guid value rather
-      ' than staying null.
-      Return ResourceGroup_ResourceGroupLK?.ResourceCategory
+      ' A missing resource group gives the empty Guid.
+      Return If(ResourceGroup_ResourceGroupLK?.ResourceCategory, Guid.Empty)
     End Get
   End Property
 
@@ -337,7 +337,7 @@ Partial Public Class HireViewModel
         Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
       End If
 
-      Return ResourceGroup_ResourceGroupLK?.VATCode
+      Return If(ResourceGroup_ResourceGroupLK?.VATCode, Guid.Empty)
     End Get
   End Property
 
@@ -381,7 +381,7 @@ Partial Public Class HireViewModel
         Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
       End If
 
-      Return ResourceGroup_ResourceGroupLK?.LedgerCode
+      Return If(ResourceGroup_ResourceGroupLK?.LedgerCode, Guid.Empty)
     End Get
   End Property
 
@@ -522,9 +522,8 @@ Partial Public Class HireViewModel
         Return False
       End If
 
-      ' The property is Boolean, so a missing resource group turns the null result into False
-      ' under Option Strict Off.
-      Return ResourceGroup_ResourceGroupLK?.Archive
+      ' A missing resource group reads as False.
+      Return If(ResourceGroup_ResourceGroupLK?.Archive, False)
     End Get
   End Property
 
@@ -682,7 +681,7 @@ Partial Public Class HireViewModel
 
       ' A missing booker reads as False, which looks the same as a booker who is not an
       ' individual.
-      Return Booker_BookerLK?.Individual
+      Return If(Booker_BookerLK?.Individual, False)
     End Get
   End Property
 
@@ -726,7 +725,7 @@ Partial Public Class HireViewModel
 
       ' A missing booker converts to 0. For example, with no booker loaded under Auto in
       ' ViewForm, the test below sees 0 and hides the field.
-      Return Booker_BookerLK?.ContactCategory
+      Return If(Booker_BookerLK?.ContactCategory, 0)
     End Get
   End Property
 

@@ -310,9 +310,9 @@ Partial Public Class LKAuditionApplicantViewModel
     Public ReadOnly Property ApplicationDateTime As Date Implements ILKAuditionApplicantViewModel.ApplicationDateTime
         Get
             If Bootstrapper.isDesignMode OrElse LKAuditionApplicantModel Is Nothing Then
-                ' ApplicationDateTime is not nullable, so a placeholder date is needed here. CDate
-                ' reads the string using the current culture's date rules.
-                ApplicationDateTime = CDate("01-Jan-2000")
+                ' ApplicationDateTime is not nullable, so a placeholder date is needed here. It is
+                ' built from its parts, so the current culture's date rules do not apply.
+                ApplicationDateTime = New Date(2000, 1, 1)
             Else
                 ApplicationDateTime = LKAuditionApplicantModel.ApplicationDateTime
             End If
@@ -950,7 +950,7 @@ Partial Public Class LKAuditionApplicantViewModel
             If Bootstrapper.isDesignMode OrElse LKAuditionApplicantModel Is Nothing Then
                 ' The design-time date is a real value, so LeaveRequestDate_Visible shows the
                 ' field in design mode.
-                LeaveRequestDate = CDate("01-Jan-2000")
+                LeaveRequestDate = New Date(2000, 1, 1)
             Else
                 If LKAuditionApplicantModel.LeaveRequestDate.HasValue Then
                     LeaveRequestDate = LKAuditionApplicantModel.LeaveRequestDate.Value
@@ -1115,7 +1115,7 @@ Partial Public Class LKAuditionApplicantViewModel
             If Bootstrapper.isDesignMode OrElse LKAuditionApplicantModel Is Nothing Then
                 ' The design-time finish date has a value, so the field is visible on the design
                 ' surface.
-                FinishDate = CDate("01-Jan-2000")
+                FinishDate = New Date(2000, 1, 1)
             Else
                 If LKAuditionApplicantModel.FinishDate.HasValue Then
                     FinishDate = LKAuditionApplicantModel.FinishDate.Value
@@ -1169,7 +1169,7 @@ Partial Public Class LKAuditionApplicantViewModel
             If Bootstrapper.isDesignMode OrElse LKAuditionApplicantModel Is Nothing Then
                 ' The design-time change request date has a value, so the field is visible on the
                 ' design surface.
-                ChangeRequestDate = CDate("01-Jan-2000")
+                ChangeRequestDate = New Date(2000, 1, 1)
             Else
                 If LKAuditionApplicantModel.ChangeRequestDate.HasValue Then
                     ChangeRequestDate = LKAuditionApplicantModel.ChangeRequestDate.Value

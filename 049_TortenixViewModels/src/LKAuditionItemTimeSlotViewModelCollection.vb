@@ -14,9 +14,16 @@ Public Class LKAuditionItemTimeSlotViewModelCollection
                         'do nothing
                     Else
                         'Attempt lookup
-                        If LKFilter.Length >= 3 Then
+                        'Reads made while a search for the same filter is running start no other
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim Filter As String = LKFilter
+                            m_LoadingFilter = Filter
                             Dim t = Task.Run(Async Function()
-                                                 Await LoadLookupItemsAsync("AuditionItem like '" & LKFilter.Replace("'", "''") & "%'")
+                                                 Try
+                                                     Await LoadLookupItemsAsync("AuditionItem like '" & Filter.Replace("'", "''") & "%'")
+                                                 Finally
+                                                     If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                                 End Try
                                                  RaisePropertyChanged("vmFilteredLK")
                                              End Function).ConfigureAwait(False)
                         End If
@@ -25,7 +32,7 @@ Public Class LKAuditionItemTimeSlotViewModelCollection
                     End If
                 Else
 
-                    Dim f As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim f As IEnumerable(Of LKAuditionItemTimeSlotViewModel) = GetFilteredLKList()
                     If f IsNot Nothing Then
                         Return f
                     Else
@@ -56,6 +63,7 @@ Public Class LKAuditionItemTimeSlotViewModelCollection
         End Set
     End Property
     Private _vmLK As ObservableCollection(Of LKAuditionItemTimeSlotViewModel)
+    Private m_LoadingFilter As String
     Private Sub ListChanged(ByVal sender As Object, ByVal e As EventArgs)
     End Sub
     Public Sub SetSelected(ByVal Index As Integer)
@@ -67,9 +75,10 @@ Public Class LKAuditionItemTimeSlotViewModelCollection
 
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If vmLK Is Nothing Then Return
         Dim vmLKItem As LKAuditionItemTimeSlotViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
 
-        vmLKItem.LookupChanged("")
+        If vmLKItem IsNot Nothing Then vmLKItem.LookupChanged("")
     End Sub
     Public Overrides Sub FilterChanged()
 

@@ -394,7 +394,7 @@ Public Class StudyWB
                     End If
                 End If
 
-                If Me.RelationshipType = Guid.Empty Then
+                If Me.RelationshipType = Guid.Empty AndAlso Me.Relationship <> "" Then
                     'create a new entry in Relationship Types 
                     Me.RelationshipType = Guid.NewGuid()
                     Dim dp As New ImportRelationshipType
@@ -564,7 +564,7 @@ Public Class StudyWB
 
                         If lrcr.ModelList.Count > 0 Then
                             Me.Package = lrcr.ModelList(0).Package
-                            Me.InvoiceTransID = lrcr.ModelList(0).InvoiceTransID
+                            Me.InvoiceTransID = lrcr.ModelList(0).InvoiceTransID.GetValueOrDefault
                         End If
 
                     End If
@@ -591,7 +591,10 @@ Public Class StudyWB
                     If Me.InvoiceTransID = Guid.Empty Then
                         'There is not an existing invoice
                         Me.InvoiceTransID = Guid.NewGuid()
-                        CType(fpcr, ImportPackage).InvoiceTransID = Me.InvoiceTransID
+                        ' A package found on the server is not queued, so a header made for one
+                        ' that has none is not written onto it: each row for that pupil gets an
+                        ' invoice of its own.
+                        If fpcr IsNot Nothing Then CType(fpcr, ImportPackage).InvoiceTransID = Me.InvoiceTransID
 
                         'Add Invoice header
                         Dim dp As New ImportInvoice
@@ -833,9 +836,10 @@ Public Class StudyWB
                             pupm.MedicalNotes = pp.MedicalNotes
                             pupm.ContactModel = Nothing
                             ' The parent becomes the pupil's first contact, with the
-                            ' relationship type resolved for this row.
+                            ' relationship type resolved for this row. A row with no relationship
+                            ' leaves the relationship type unset.
                             pupm.Contact1ID = pp.ParentID
-                            pupm.Contact1RelationshipType = pp.RelationshipType
+                            If pp.RelationshipType <> Guid.Empty Then pupm.Contact1RelationshipType = pp.RelationshipType
                             Dim lrcp = Await dp.UpdatePupilAsync(pupm, False)
                             If Not lrcp.Success Then
                                 ErrorAction("Commit failed " & lrcp.ErrorContext.Message)
