@@ -57,7 +57,7 @@ Public Class LKCampaignStageViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim modItem As LKCampaignStageViewModel = Me.vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault()
 
-        modItem.LookupChanged()
+        If Not modItem Is Nothing Then modItem.LookupChanged()
     End Sub
 
     ''' <summary>
