@@ -77,7 +77,7 @@ Public Class LKCampaignViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         ' This searches the full list, so archived or filtered-out items can still be refreshed.
         Dim LK = vmLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        LK.LookupChanged("")
+        If LK IsNot Nothing Then LK.LookupChanged("")
     End Sub
 
     Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKCampaignViewModel)
