@@ -44,7 +44,7 @@ Public Class LKCardScheduleLineViewModelCollection : Inherits LKBaseViewModelCol
                 Else
                     ' A list from GetFilteredLKList wins, and the Take limit applies only when
                     ' it is Nothing.
-                    Dim lst As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim lst As IEnumerable(Of LKCardScheduleLineViewModel) = GetFilteredLKList()
                     If lst IsNot Nothing Then Return lst
                     If EnsembleViewModel.IncludeArchive Then
                         'Use take for performance reasons
@@ -103,7 +103,7 @@ Public Class LKCardScheduleLineViewModelCollection : Inherits LKBaseViewModelCol
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         ' The search uses the full loaded list, not the filtered view.
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
@@ -129,7 +129,7 @@ Public Class LKCardScheduleLineViewModelCollection : Inherits LKBaseViewModelCol
             ' load on every read.
             vmLK = New ObservableCollection(Of LKCardScheduleLineViewModel)
         Else
-            vmLK = New ObservableCollection(Of LKCardScheduleLineViewModel)
+            Dim newLK As New ObservableCollection(Of LKCardScheduleLineViewModel)
             For Each LK In reply.ModelList
                 'Hack for Studentbase.BaseViewModelList
                 'The model itself is in .model.
@@ -144,8 +144,9 @@ Public Class LKCardScheduleLineViewModelCollection : Inherits LKBaseViewModelCol
                 'BaseViewModelLaist<T> automatically uses the model if in the viewmodel
                 Dim LK_VM As New LKCardScheduleLineViewModel With {.LKCardScheduleLineModel = LK,
                         .ParentCollection = Me}
-                vmLK.Add(LK_VM)
+                newLK.Add(LK_VM)
             Next
+            vmLK = newLK
         End If
         RaisePropertyChanged("vmFilteredLK")
         ' A line is only selected when something was loaded.
