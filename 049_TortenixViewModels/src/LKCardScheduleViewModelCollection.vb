@@ -10,6 +10,8 @@ Public Class LKCardScheduleViewModelCollection
     Inherits LKBaseViewModelCollection
 
     Private m_vmLK As ObservableCollection(Of LKCardScheduleViewModel)
+    Private m_LoadGeneration As Integer
+    Private m_StartedGeneration As Integer = -1
 
     Public ReadOnly Property vmFilteredLK() As IEnumerable(Of LKCardScheduleViewModel)
         Get
@@ -20,14 +22,21 @@ Public Class LKCardScheduleViewModelCollection
                     If LoadLargeTableLKRecords() = False Then
                         ' Below three characters nothing is loaded, so the getter keeps returning
                         ' Nothing until the filter is long enough.
-                        If 3 <= LKFilter.Length Then
+                        ' Only one load is started for each filter generation.
+                        Dim generation As Integer = m_LoadGeneration
+                        If 3 <= LKFilter.Length AndAlso Interlocked.Exchange(m_StartedGeneration, generation) <> generation Then
                             ' The load is not awaited; the getter returns Nothing now and is read
                             ' again when the load raises the change.
                             Task.Run(Async Function()
                                          ' Quotes are doubled so the filter text stays inside the
                                          ' literal, and the trailing % makes it a prefix match,
                                          ' e.g. "AB" matches "AB123".
-                                         Await LoadLookupItemsAsync("InvoiceTransID like '" & LKFilter.Replace("'", "''") & "%'", False)
+                                         Try
+                                             Await LoadLookupItemsAsync("InvoiceTransID like '" & LKFilter.Replace("'", "''") & "%'", False)
+                                         Finally
+                                             ' A load that throws lets the next read try again.
+                                             Interlocked.CompareExchange(m_StartedGeneration, -1, generation)
+                                         End Try
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
@@ -36,7 +45,7 @@ Public Class LKCardScheduleViewModelCollection
                     Return Nothing
                 End If
 
-                Dim vmFilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim vmFilteredList As IEnumerable(Of LKCardScheduleViewModel) = GetFilteredLKList()
 
                 If vmFilteredList IsNot Nothing Then
                     Return vmFilteredList
@@ -92,20 +101,24 @@ Public Class LKCardScheduleViewModelCollection
 
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If vmLK Is Nothing Then Return
         Dim LKCardschedulevm As LKCardScheduleViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-        LKCardschedulevm.LookupChanged("")
+        If LKCardschedulevm IsNot Nothing Then LKCardschedulevm.LookupChanged("")
 
     End Sub
 
     Public Overrides Sub FilterChanged()
         ' Clearing the list makes the next read of vmFilteredLK start a fresh load for the new
         ' filter.
+        Interlocked.Increment(m_LoadGeneration)
         vmLK = Nothing
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
         Dim DP As CardScheduleProxy
         Dim RealData As ServerLKModelListReplyContext(Of LKCardScheduleModel)
+        Dim vmList As ObservableCollection(Of LKCardScheduleViewModel)
+        Dim generation As Integer = m_LoadGeneration
 
         DP = New CardScheduleProxy
 
@@ -114,19 +127,22 @@ Public Class LKCardScheduleViewModelCollection
         If RealData.Success = False Then
             ' Even on failure vmLK gets an empty list, not Nothing, so the getter does not start
             ' another load until the filter changes.
-            vmLK = New ObservableCollection(Of LKCardScheduleViewModel)
+            vmList = New ObservableCollection(Of LKCardScheduleViewModel)
         Else
-            vmLK = New ObservableCollection(Of LKCardScheduleViewModel)
+            vmList = New ObservableCollection(Of LKCardScheduleViewModel)
 
             For Each LKCardSchedule As LKCardScheduleModel In RealData.ModelList
                 Dim vmLKCardscheduleItem As LKCardScheduleViewModel
                 vmLKCardscheduleItem = New LKCardScheduleViewModel
                 vmLKCardscheduleItem.LKCardScheduleModel = LKCardSchedule
                 vmLKCardscheduleItem.ParentCollection = Me
-                vmLK.Add(vmLKCardscheduleItem)
+                vmList.Add(vmLKCardscheduleItem)
             Next
 
         End If
+        ' A reply for a filter that has since changed is dropped.
+        If generation <> m_LoadGeneration Then Return RealData
+        vmLK = vmList
         RaisePropertyChanged("vmFilteredLK")
         ' 5.16.79
         If vmLK.Count > 0 Then Call SetSelected(-1)
