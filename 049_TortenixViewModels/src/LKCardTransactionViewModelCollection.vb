@@ -35,8 +35,12 @@ Public Class LKCardTransactionViewModelCollection
                                          ' Single quotes are doubled so the typed text stays
                                          ' inside the predicate's string literal. The trailing
                                          ' % matches debtor names that start with the filter.
-                                         Await LoadLookupItemsAsync($"Debtor like '{LKFilter.Replace("'", "''")}%'")
-                                         RaisePropertyChanged(NameOf(vmFilteredLK))
+                                         Try
+                                             Await LoadLookupItemsAsync($"Debtor like '{LKFilter.Replace("'", "''")}%'")
+                                             RaisePropertyChanged(NameOf(vmFilteredLK))
+                                         Catch ex As Exception
+                                             BaseViewModel.DisplayErrorMessage("Lookup Card Transaction", ex)
+                                         End Try
                                      End Function).ConfigureAwait(False)
                         End If
                     End If
@@ -44,7 +48,7 @@ Public Class LKCardTransactionViewModelCollection
                     Return Nothing
                 End If
 
-                Dim listResults As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim listResults As IEnumerable(Of LKCardTransactionViewModel) = GetFilteredLKList()?.Cast(Of LKCardTransactionViewModel)()
 
                 If listResults IsNot Nothing Then
                     Return listResults
