@@ -2192,7 +2192,7 @@ Public Class LKConfigurationViewModel
 
     Public ReadOnly Property AdultAge As Byte Implements ILKConfigurationViewModel.AdultAge
         Get
-            Return If(Core.ViewModels.Bootstrapper.isDesignMode OrElse LKConfigurationModel Is Nothing, 1, LKConfigurationModel.AdultAge.Value)
+            Return If(Core.ViewModels.Bootstrapper.isDesignMode OrElse LKConfigurationModel Is Nothing, 1, LKConfigurationModel.AdultAge.GetValueOrDefault())
         End Get
     End Property
 
