@@ -29,9 +29,9 @@ Public Class LKConfigurationViewModelCollection : Inherits LKBaseViewModelCollec
                     If EnsembleViewModel.IncludeArchive Then
                         ' Both sides are lower-cased, so the prefix match ignores case: filter
                         ' "Ab" matches "abc" and "ABD".
-                        Return VMLK.Where(Function(x) x.BusinessName.ToLower().StartsWith(LKFilter.ToLower())).Take(EnsembleViewModel.LookupTakeNo)
+                        Return VMLK.Where(Function(x) x.BusinessName.ToLower().StartsWith(LKFilter.ToLower())).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     Else
-                        Return VMLK.Where(Function(x) x.BusinessName.ToLower().StartsWith(LKFilter.ToLower()) AndAlso (Not x.Archive)).Take(EnsembleViewModel.LookupTakeNo)
+                        Return VMLK.Where(Function(x) x.BusinessName.ToLower().StartsWith(LKFilter.ToLower()) AndAlso (Not x.Archive)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     End If
                 End If
             Catch ex As Exception
@@ -70,8 +70,9 @@ Public Class LKConfigurationViewModelCollection : Inherits LKBaseViewModelCollec
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         ' Searches the full VMLK, so items outside the current filter can still be refreshed.
+        If VMLK Is Nothing Then Return
         Dim RecordList = VMLK.Where(Function(LK) LK.ID = ID).FirstOrDefault()
-        RecordList.LookupChanged("")
+        If RecordList IsNot Nothing Then RecordList.LookupChanged("")
     End Sub
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim LKProxy As New ConfigurationProxy
