@@ -40,7 +40,7 @@ Public Class LKContactActivityAttachmentViewModelCollection
                     End If
                     Return Nothing
                 Else
-                    Dim vmFilteredLKList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim vmFilteredLKList As IEnumerable(Of LKContactActivityAttachmentViewModel) = GetFilteredLKList()
                     If vmFilteredLKList IsNot Nothing Then
                         Return vmFilteredLKList
                     ElseIf EnsembleViewModel.IncludeArchive Then
@@ -73,8 +73,8 @@ Public Class LKContactActivityAttachmentViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
-        Dim LK = vmLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        LK.LookupChanged("")
+        Dim LK = vmLK?.Where(Function(x) x.ID = ID).FirstOrDefault
+        LK?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
