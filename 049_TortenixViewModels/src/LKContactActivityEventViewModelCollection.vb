@@ -29,7 +29,7 @@ Public Class LKContactActivityEventViewModelCollection : Inherits LKBaseViewMode
 				End If
 
 
-				Dim filtered As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+				Dim filtered As IEnumerable(Of LKContactActivityEventViewModel) = GetFilteredLKList()
 
 				If filtered IsNot Nothing Then
 					Return filtered
@@ -80,7 +80,7 @@ Public Class LKContactActivityEventViewModelCollection : Inherits LKBaseViewMode
 	End Sub
 
 	Public Overrides Sub RefreshModifiedItem(ID As Guid)
-		vmLK.Where(Function(LK As LKContactActivityEventViewModel) LK.ID = ID).FirstOrDefault.LookupChanged("")
+		vmLK?.Where(Function(LK As LKContactActivityEventViewModel) LK.ID = ID).FirstOrDefault()?.LookupChanged("")
 	End Sub
 
 	Public Overrides Sub FilterChanged()
