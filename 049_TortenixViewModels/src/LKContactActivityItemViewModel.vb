@@ -839,8 +839,9 @@ Public Class LKContactActivityItemViewModel
 
       Else
 
-        ' This path reads two characters, so ContactName must hold at least two here. A one-word
+        ' This path reads two characters, and a shorter name is returned whole. A one-word
         ' name such as "Bob" gives "BO".
+        If ContactName.Length < 2 Then Return (ContactName.ToUpper)
         Return (ContactName.Substring(0, 2).ToUpper)
 
       End If
