@@ -18,7 +18,7 @@ Public Class LKContactActivityItemViewModelCollection
                     End If
                     Return Nothing
                 End If
-                Dim tempLK As IEnumerable(Of LKContactViewModel) = Me.GetFilteredLKList()
+                Dim tempLK As IEnumerable(Of LKContactActivityItemViewModel) = Me.GetFilteredLKList()
                 If tempLK IsNot Nothing Then
                     Return tempLK
                 Else
@@ -65,15 +65,18 @@ Public Class LKContactActivityItemViewModelCollection
     ''' <param name="Index"></param>
     ''' <remarks></remarks>
     Public Sub SetSelected(Index As Integer)
+        Dim filteredLK As IEnumerable(Of LKContactActivityItemViewModel) = Me.vmFilteredLK
+        If filteredLK Is Nothing Then Return
         If Index = -1 Then
-            Me.CurrentLKModel = Me.vmFilteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
+            Me.CurrentLKModel = filteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
         Else
-            Me.CurrentLKModel = Me.vmFilteredLK(Index)
+            Me.CurrentLKModel = filteredLK(Index)
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If Me.vmLK Is Nothing Then Return
         Dim vmLKModel As LKContactActivityItemViewModel = Me.vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault()
-        vmLKModel.LookupChanged()
+        If vmLKModel IsNot Nothing Then vmLKModel.LookupChanged()
     End Sub
 
     Public Overrides Sub FilterChanged()
