@@ -43,8 +43,9 @@ Public Class LKContactActivityViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
+        If Me.vmLK Is Nothing Then Return
         Dim LK = Me.vmLK.Where(Function(dd) dd.ID = ID).FirstOrDefault
-        LK.LookupChanged("")
+        If LK IsNot Nothing Then LK.LookupChanged("")
 
     End Sub
 
