@@ -11,10 +11,18 @@ Imports Tortenix.Core.ViewModels
 
 Public Class LKContactAssociationViewModelCollection
     Inherits LKBaseViewModelCollection
+    Private m_LookupLoad As Task
     Private Async Function LookupChangedListAsync() As Task
-        ' Single quotes are doubled so typed text stays inside the string literal; the trailing %
-        ' makes this a prefix match on ContactID.
-        Await LoadLookupItemsAsync("ContactID like '" & LKFilter.Replace("'", "''") & "%'")
+        ' The load yields first, so the read that started it returns before the list is
+        ' filled, and the change notice below comes after that read.
+        Await Task.Yield()
+        Try
+            ' Single quotes are doubled so typed text stays inside the string literal; the trailing %
+            ' makes this a prefix match on ContactID.
+            Await LoadLookupItemsAsync("ContactID like '" & LKFilter.Replace("'", "''") & "%'")
+        Catch ex As Exception
+            vmLK = New ObservableCollection(Of LKContactAssociationViewModel)
+        End Try
         RaisePropertyChanged("vmFilteredLK")
     End Function
     ReadOnly Property vmFilteredLK() As IEnumerable(Of LKContactAssociationViewModel)
@@ -24,10 +32,10 @@ Public Class LKContactAssociationViewModelCollection
                 If vmLK Is Nothing Then
                     If Not LoadLargeTableLKRecords() Then
                         ' A server load starts only once at least three characters are typed.
-                        If LKFilter.Length >= 3 Then
+                        If LKFilter.Length >= 3 AndAlso (m_LookupLoad Is Nothing OrElse m_LookupLoad.IsCompleted) Then
                             ' The getter cannot await, so the load runs in the background and
                             ' reports back through the vmFilteredLK change it raises.
-                            Task.Run(AddressOf LookupChangedListAsync).ConfigureAwait(False)
+                            m_LookupLoad = LookupChangedListAsync()
                         End If
                     End If
                     Return Nothing
@@ -79,11 +87,13 @@ Public Class LKContactAssociationViewModelCollection
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
         Dim vmAssociation As LKContactAssociationViewModel
+        If vmLK Is Nothing Then Return
         vmAssociation = (From LK In vmLK Where LK.ID = ID).FirstOrDefault
-        vmAssociation.LookupChanged()
+        If vmAssociation IsNot Nothing Then vmAssociation.LookupChanged()
     End Sub
     Public Overrides Sub FilterChanged()
         ' The next read of vmFilteredLK then starts a fresh load for the current filter.
+        m_LookupLoad = Nothing
         vmLK = Nothing
     End Sub
     Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
