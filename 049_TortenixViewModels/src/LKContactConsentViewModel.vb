@@ -53,7 +53,7 @@ Public Class LKContactConsentViewModelCollection
 
                 ' A non-Nothing result from GetFilteredLKList takes precedence over the archive
                 ' rule and the LookupTakeNo limit below.
-                Dim FilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim FilteredList As IEnumerable(Of LKContactConsentViewModel) = GetFilteredLKList()
 
                 If Not FilteredList Is Nothing Then Return FilteredList
 
@@ -152,7 +152,9 @@ Public Class LKContactConsentViewModelCollection
     ''' </summary>
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        If vmLK Is Nothing Then Exit Sub
+        Dim ModifiedItem As LKContactConsentViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        If Not ModifiedItem Is Nothing Then ModifiedItem.LookupChanged("")
 
     End Sub
 
