@@ -73,8 +73,13 @@ Public Class LKContactTagViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If vmLK Is Nothing Then
+            Return
+        End If
         Dim vmLKItem As LKContactTagViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-        vmLKItem.LookupChanged("")
+        If Not vmLKItem Is Nothing Then
+            vmLKItem.LookupChanged("")
+        End If
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
