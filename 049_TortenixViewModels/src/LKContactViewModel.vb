@@ -1421,12 +1421,12 @@ Public Class LKContactViewModel
 
     Public Property ZendevioContactModel As ZendevioContactModel
         Get
-            If ZendevioContactID IsNot Nothing Then
+            If LKContactModel IsNot Nothing AndAlso ZendevioContactID IsNot Nothing Then
                 ' The lookup starts in the background and this getter returns at once with the
                 ' model it already holds. That model is Nothing until the fetch completes.
                 ' When the fetch completes, the setter's change notifications make bindings
-                ' read the loaded profile. Reading ZendevioSignIn or ZendevioName is enough to
-                ' start the lookup.
+                ' read the loaded profile. Once LKContactModel is loaded, reading ZendevioSignIn
+                ' or ZendevioName is enough to start the lookup.
                 If ZendevioLoaded = False Then Task.Run(Async Function()
                                                             Await GetZendevioDetails()
                                                         End Function)
