@@ -19,9 +19,9 @@ Public Class LKContactViewModelCollection : Inherits LKBaseViewModelCollection
                     Return Nothing
                 End If
                 Dim F As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
-                If F IsNot Nothing Then Return F
-                If EnsembleViewModel.IncludeArchive Then Return vmLK.Take(EnsembleViewModel.LookupTakeNo)
-                Return vmLK.Where(Function(x) Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
+                If F Is Nothing Then F = vmLK
+                If EnsembleViewModel.IncludeArchive Then Return F.Take(EnsembleViewModel.LookupTakeNo)
+                Return F.Where(Function(x) Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
             Catch ex As Exception
                 Return Nothing
             End Try
@@ -52,7 +52,7 @@ Public Class LKContactViewModelCollection : Inherits LKBaseViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.FirstOrDefault(Function(LK) LK.ID = ID).LookupChanged("")
+        vmLK?.FirstOrDefault(Function(LK) LK.ID = ID)?.LookupChanged("")
     End Sub
     Public Overrides Sub FilterChanged()
         vmLK = Nothing
@@ -356,11 +356,12 @@ Public Class LKContactViewModelCollection : Inherits LKBaseViewModelCollection
         Dim ContactProxy As New DataProxy.ContactProxy
         Dim LKReply = Await ContactProxy.ContactLookupAsync(Predicate, UseMaster)
         If LKReply.Success Then
-            Me.vmLK = New ObservableCollection(Of LKContactViewModel)
+            Dim NewLK = New ObservableCollection(Of LKContactViewModel)
             For Each TT In LKReply.ModelList
                 Dim vm = New LKContactViewModel With {.LKContactModel = TT, .ParentCollection = Me}
-                Me.vmLK.Add(vm)
+                NewLK.Add(vm)
             Next
+            Me.vmLK = NewLK
         Else
             Me.vmLK = New ObservableCollection(Of LKContactViewModel)
         End If
