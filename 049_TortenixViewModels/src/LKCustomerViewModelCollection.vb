@@ -8,6 +8,7 @@ Public Class LKCustomerViewModelCollection
     Inherits LKBaseViewModelCollection
 
     Private m_vmLK As ObservableCollection(Of LKCustomerViewModel)
+    Private m_LoadingFilter As String
 
     Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKCustomerViewModel)
         Get
@@ -15,7 +16,10 @@ Public Class LKCustomerViewModelCollection
                 If vmLK Is Nothing Then
                     If Not LoadLargeTableLKRecords() Then
                         ' Under three characters, nothing is fetched and the list stays Nothing.
-                        If LKFilter.Length >= 3 Then
+                        ' Reads made while a fetch for the same filter is running start no other.
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim Filter As String = LKFilter
+                            m_LoadingFilter = Filter
                             ' The load is not awaited, so this read returns Nothing; raising
                             ' vmFilteredLK afterwards makes bindings read again once vmLK is
                             ' filled.
@@ -23,15 +27,19 @@ Public Class LKCustomerViewModelCollection
                                          ' Single quotes are doubled so the typed text cannot end
                                          ' the SQL literal; the trailing % makes it a prefix match
                                          ' on CustomerNo.
-                                         Await LoadLookupItemsAsync("CustomerNo like " & "'" & LKFilter.Replace("'", "''") & "%'")
-                                         RaisePropertyChanged("vmFilteredLK")
+                                         Try
+                                             Await LoadLookupItemsAsync("CustomerNo like " & "'" & Filter.Replace("'", "''") & "%'")
+                                             RaisePropertyChanged("vmFilteredLK")
+                                         Finally
+                                             If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                         End Try
                                      End Function).ConfigureAwait(False)
                         End If
                     End If
 
                     Return Nothing
                 Else
-                    Dim LKModelList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim LKModelList As IEnumerable(Of LKCustomerViewModel) = GetFilteredLKList()
                     If LKModelList IsNot Nothing Then Return LKModelList
                     If EnsembleViewModel.IncludeArchive Then
                         Return vmLK.Take(EnsembleViewModel.LookupTakeNo)
@@ -78,7 +86,7 @@ Public Class LKCustomerViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
