@@ -19,7 +19,7 @@ Public Class LKDLInvoiceLineViewModelCollection
 
                     Return Nothing
                 Else
-                    Dim lks As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim lks As IEnumerable(Of LKDLInvoiceLineViewModel) = GetFilteredLKList()
 
                     If lks IsNot Nothing Then
                         Return lks
@@ -67,16 +67,19 @@ Public Class LKDLInvoiceLineViewModelCollection
     Private m_vmLK As ObservableCollection(Of LKDLInvoiceLineViewModel)
 
     Public Sub SetSelected(Index As Integer)
+        Dim filtered = VMFilteredLK
+        If filtered Is Nothing Then Exit Sub
         If Index = -1 Then
-            CurrentLKModel = VMFilteredLK.Where(Function(x) x.ShowItem = True And Not x.Archive).FirstOrDefault
+            CurrentLKModel = filtered.Where(Function(x) x.ShowItem = True And Not x.Archive).FirstOrDefault
         Else
-            CurrentLKModel = VMFilteredLK(Index)
+            CurrentLKModel = filtered(Index)
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
+        If VMLK Is Nothing Then Exit Sub
         Dim LK = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        LK.LookupChanged("")
+        If LK IsNot Nothing Then LK.LookupChanged("")
 
     End Sub
 
