@@ -430,7 +430,7 @@ Public Class LKDLInvoiceViewModel
 			Get
 				If Bootstrapper.isDesignMode Then Return 1
 				If LKDLInvoiceModel Is Nothing Then Return 1
-				Return Me.LKDLInvoiceModel.InvoiceType.Value
+				Return Me.LKDLInvoiceModel.InvoiceType.GetValueOrDefault()
 			End Get
 		End Property
 
