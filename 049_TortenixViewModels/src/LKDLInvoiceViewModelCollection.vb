@@ -21,13 +21,14 @@ Public Class LKDLInvoiceViewModelCollection
                         ' While the list is unloaded, nothing loads below three characters; from
                         ' three on, the load runs in the background and the getter returns Nothing
                         ' until vmFilteredLK is raised again.
-                        If LKFilter.Length >= 3 Then
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            m_LoadingFilter = LKFilter
                             Task.Run(AddressOf LoadBigList).ConfigureAwait(False)
                         End If
                     End If
                     Return Nothing
                 End If
-                Dim indList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim indList As IEnumerable(Of LKDLInvoiceViewModel) = GetFilteredLKList()
                 ' A non-null result here overrides the archive rule and the LookupTakeNo cap.
                 If indList IsNot Nothing Then Return indList
                 If EnsembleViewModel.IncludeArchive = True Then Return vmLK.Take(EnsembleViewModel.LookupTakeNo)
@@ -42,6 +43,7 @@ Public Class LKDLInvoiceViewModelCollection
     ''' Local list to store LK data. 
     ''' </summary>
     Dim m_vmLK As ObservableCollection(Of LKDLInvoiceViewModel)
+    Private m_LoadingFilter As String
     Public Property vmLK As ObservableCollection(Of LKDLInvoiceViewModel)
         Get
             Return m_vmLK
@@ -69,7 +71,7 @@ Public Class LKDLInvoiceViewModelCollection
     ''' Force object with specific GUID to refresh itself. 
     ''' </summary>
     Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
     ''' <summary>
     ''' called when Filter property is changed (on search) 
@@ -81,7 +83,14 @@ Public Class LKDLInvoiceViewModelCollection
     Private Async Function LoadBigList() As Task
         ' Single quotes in the filter are doubled so it stays inside the quoted literal; the
         ' trailing % matches invoice numbers starting with the filter.
-        Await LoadLookupItemsAsync("TransNo like '" & Replace(LKFilter, "'", "''") & "%'")
+        Dim filter As String = LKFilter
+        Try
+            Await LoadLookupItemsAsync("TransNo like '" & Replace(filter, "'", "''") & "%'")
+            ' A load for an older filter that finishes last clears the list so the current filter loads again.
+            If filter <> LKFilter Then vmLK = Nothing
+        Finally
+            If m_LoadingFilter = filter Then m_LoadingFilter = Nothing
+        End Try
         RaisePropertyChanged("vmFilteredLK")
     End Function
 #End Region
