@@ -16,13 +16,21 @@ Public Class LKDLReceiptViewModelCollection
                 If (VMLK Is Nothing) Then
                     If (LoadLargeTableLKRecords()) Then Exit Try
                     'first see if we can use the filter
-                    If (LKFilter.Length >= 3) Then Task.Run(
+                    Dim filter As String = LKFilter
+                    If (filter.Length >= 3) AndAlso filter <> m_LoadingFilter Then
+                        m_LoadingFilter = filter
+                        Task.Run(
                         Async Function()
-                            ' Single quotes are doubled so the typed text stays inside the string
-                            ' literal, and the trailing % makes this a prefix match on TransNo.
-                            Await LoadLookupItemsAsync("TransNo like '" & LKFilter.Replace("'", "''") & "%'", False)
+                            Try
+                                ' Single quotes are doubled so the typed text stays inside the string
+                                ' literal, and the trailing % makes this a prefix match on TransNo.
+                                Await LoadLookupItemsAsync("TransNo like '" & filter.Replace("'", "''") & "%'", False)
+                            Finally
+                                If m_LoadingFilter = filter Then m_LoadingFilter = Nothing
+                            End Try
                             RaisePropertyChanged("VMFilteredLK")
                         End Function).ConfigureAwait(False)
+                    End If
                     Exit Try
                 End If
                 Dim lkdlTmp = GetFilteredLKList()
@@ -44,7 +52,7 @@ Public Class LKDLReceiptViewModelCollection
 
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
@@ -68,6 +76,8 @@ Public Class LKDLReceiptViewModelCollection
     End Property
 
     Private m_vmLK As ObservableCollection(Of LKDLReceiptViewModel)
+
+    Private m_LoadingFilter As String
 
     Private Sub ListChanged(sender As Object, e As EventArgs)
 
