@@ -10,6 +10,7 @@ Public Class LKDashboardItemViewModelCollection
     Inherits LKBaseViewModelCollection
     
     Private m_vmLK As ObservableCollection(Of LKDashboardItemViewModel)
+    Private m_LoadingFilter As String
     
     Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKDashboardItemViewModel)
         Get
@@ -20,7 +21,9 @@ Public Class LKDashboardItemViewModelCollection
                     Else
                         ' Filters shorter than three characters load nothing, so the list
                         ' stays empty.
-                        If (LKFilter.Length >= 3) Then
+                        Dim filter As String = LKFilter
+                        If (filter.Length >= 3) AndAlso filter <> m_LoadingFilter Then
+                            m_LoadingFilter = filter
                             ' The load runs in the background and the getter returns Nothing
                             ' at once. Raising vmFilteredLK after the load makes bindings read
                             ' the property again.
@@ -29,17 +32,21 @@ Public Class LKDashboardItemViewModelCollection
                                          ' cannot end the SQL string literal early. The
                                          ' trailing % matches descriptions that start with the
                                          ' filter.
-                                         Await LoadLookupItemsAsync("DashBoardItemDsc like '" & LKFilter.Replace("'", "''") & "%'", False)
+                                         Try
+                                             Await LoadLookupItemsAsync("DashBoardItemDsc like '" & filter.Replace("'", "''") & "%'", False)
+                                         Finally
+                                             If m_LoadingFilter = filter Then m_LoadingFilter = Nothing
+                                         End Try
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
                         Return Nothing
                     End If
                 End If
-                Dim gcl As IEnumerable(Of LKContactViewModel)
-                gcl = CType(GetFilteredLKList(), IEnumerable(Of LKContactViewModel))
+                Dim gcl As IEnumerable(Of LKDashboardItemViewModel)
+                gcl = CType(GetFilteredLKList(), IEnumerable(Of LKDashboardItemViewModel))
                 If Not gcl Is Nothing Then
-                    Return CType(gcl, IEnumerable(Of LKDashboardItemViewModel))
+                    Return gcl
                 ElseIf EnsembleViewModel.IncludeArchive Then
                     Return vmLK.Take(EnsembleViewModel.LookupTakeNo)
                 Else
@@ -87,8 +94,9 @@ Public Class LKDashboardItemViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ByVal ID As System.Guid)
+        If vmLK Is Nothing Then Return
         Dim vm = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-        vm.LookupChanged("")
+        If Not vm Is Nothing Then vm.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
