@@ -1704,7 +1704,7 @@ Implements ILKDebtorViewModel
     Public Property ZendevioContactModel As ZendevioContactModel
         Get
 
-            If ZendevioContactID.HasValue = True Then
+            If ZendevioContactID.HasValue = True AndAlso LKDebtorModel IsNot Nothing Then
 
                 ' The load starts at most once per instance, because GetZendevioDetails sets
                 ' ZendevioLoaded before its first Await. The getter does not wait for it. The
@@ -1757,9 +1757,9 @@ Implements ILKDebtorViewModel
             End If
         End Get
         Set(value As String)
-            ' This assumes the contact model has already loaded. It writes straight into the
-            ' model's EmailSignIn.
-            If ChangePropertyValue(ZendevioContactModel.EmailSignIn, value, "") = True Then
+            ' Nothing is written until the contact model has loaded. After that it writes
+            ' straight into the model's EmailSignIn.
+            If ZendevioContactModel IsNot Nothing AndAlso ChangePropertyValue(ZendevioContactModel.EmailSignIn, value, "") = True Then
                 RaisePropertyChanged("ZendevioSignIn")
                 RaisePropertyChanged("ZendevioSignIn_Visible")
             End If
@@ -1804,7 +1804,10 @@ Implements ILKDebtorViewModel
         End Get
         Set(value As String)
             ' This assumes the contact model has already loaded. The value is stored without the
-            ' "@" that the getter adds, so setting "abc" makes the getter return "@abc".
+            ' "@" that the getter adds, so setting "abc" or "@abc" makes the getter return "@abc".
+            If value IsNot Nothing AndAlso value.StartsWith("@", StringComparison.Ordinal) Then
+                value = value.Substring(1)
+            End If
             If ChangePropertyValue(ZendevioContactModel.ZendevioName, value, "") = True Then
                 RaisePropertyChanged("ZendevioName")
                 RaisePropertyChanged("ZendevioName_Visible")
