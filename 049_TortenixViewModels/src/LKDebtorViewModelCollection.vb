@@ -20,12 +20,19 @@ Public Class LKDebtorViewModelCollection
                     If LoadLargeTableLKRecords() = False Then
                         ' Filters shorter than 3 characters never start a load, so nothing is
                         ' listed until the user types more.
-                        If LKFilter.Length >= 3 Then
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_PendingFilter Then
+                            Dim f = LKFilter
+                            m_PendingFilter = f
                             Task.Run(Async Function()
                                          ' Quotes are doubled so the filter stays inside the
                                          ' string literal; the trailing % makes it a prefix match
                                          ' on AccountNo.
-                                         Await LoadLookupItemsAsync("AccountNo like '" & LKFilter.Replace("'", "''") & "%'")
+                                         Try
+                                             Await LoadLookupItemsAsync("AccountNo like '" & f.Replace("'", "''") & "%'")
+                                         Finally
+                                             If m_PendingFilter = f Then m_PendingFilter = Nothing
+                                         End Try
+                                         If f <> LKFilter Then vmLK = Nothing
                                          RaisePropertyChanged(NameOf(vmFilteredLK))
                                      End Function).ConfigureAwait(False)
                         End If
@@ -36,7 +43,13 @@ Public Class LKDebtorViewModelCollection
                 End If
                 Dim temp = GetFilteredLKList()
                 If temp IsNot Nothing Then
-                    Return temp
+                    ' A typed search leaves out archived debtors unless the archive is included;
+                    ' a debtor picked by FilterByGuid is shown even when archived.
+                    If EnsembleViewModel.IncludeArchive = True OrElse LKFilter = "" Then
+                        Return temp
+                    Else
+                        Return temp.OfType(Of LKDebtorViewModel)().Where(Function(x) x.Archive = False)
+                    End If
                 Else
                     If EnsembleViewModel.IncludeArchive = True Then
                         Return vmLK.Take(EnsembleViewModel.LookupTakeNo)
@@ -87,8 +100,9 @@ Public Class LKDebtorViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
+        If vmLK Is Nothing Then Exit Sub
         Dim l = From LK In vmLK Where LK.ID = ID
-        l.FirstOrDefault.LookupChanged()
+        l.FirstOrDefault?.LookupChanged()
 
     End Sub
 
@@ -102,6 +116,7 @@ Public Class LKDebtorViewModelCollection
         HelpPopupEnabled = True
     End Sub
     Private m_vmLK As ObservableCollection(Of LKDebtorViewModel)
+    Private m_PendingFilter As String
 
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
@@ -152,18 +167,18 @@ Public Class LKDebtorViewModelCollection
             Dim ln = LKFilter.Substring(LKFilter.IndexOf(" ") + 1).ToLower
             Return vmLK.Where(Function(x) x.Individual = True AndAlso (x.FirstName.ToLower.StartsWith(fn) And x.LastName.ToLower.StartsWith(ln)) _
             Or x.Individual = False AndAlso (x.ContactName.ToLower.StartsWith(fn) And (x.ContactName.Contains(" ") AndAlso x.ContactName.Split(" ")(1).ToLower.StartsWith(ln))) _
-             Or x.PostCode.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).OrderBy(Function(x) x.SortName)
+             Or x.PostCode.ToLower.StartsWith(LKFilter.ToLower)).OrderBy(Function(x) x.SortName).Take(EnsembleViewModel.LookupTakeNo)
         ElseIf LKFilter.Contains("@") Then
-            Return vmLK.Where(Function(x) x.Email.ToLower.Equals(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).OrderBy(Function(x) x.SortName)
+            Return vmLK.Where(Function(x) x.Email.ToLower.Equals(LKFilter.ToLower)).OrderBy(Function(x) x.SortName).Take(EnsembleViewModel.LookupTakeNo)
 
         ElseIf Char.IsNumber(LKFilter.First()) Then
             ' Stored numbers lose spaces and brackets before comparing, so "(02) 1234" matches the
             ' input "021234".
             Return vmLK.Where(Function(x) x.LandLine1.Replace(" ", "").Replace("(", "").Replace(")", "").Equals(LKFilter) Or x.Mobile1.Replace(" ", "").Replace("(", "").Replace(")", "").Equals(LKFilter) _
-                              Or (x.LandLine1.Replace(" ", "").Replace("(", "").Replace(")", "").Equals(LKFilter) Or x.LandLine1.Replace(" ", "").Replace("(", "").Replace(")", "").Equals(LKFilter))).Take(EnsembleViewModel.LookupTakeNo).OrderBy(Function(x) x.SortName)
+                              Or (x.LandLine1.Replace(" ", "").Replace("(", "").Replace(")", "").Equals(LKFilter) Or x.LandLine1.Replace(" ", "").Replace("(", "").Replace(")", "").Equals(LKFilter))).OrderBy(Function(x) x.SortName).Take(EnsembleViewModel.LookupTakeNo)
         Else 'AlL
             Return vmLK.Where(Function(x) x.Individual = True AndAlso x.LastName.ToLower.StartsWith(LKFilter.ToLower) Or x.Individual = False And (x.ContactName.ToLower.StartsWith(LKFilter.ToLower) Or x.ContactName.Contains(" ") AndAlso (x.ContactName.Contains(" ") AndAlso x.ContactName.Split(" ")(1).ToLower.StartsWith(LKFilter.ToLower))) _
-            Or x.PostCode.ToLower.StartsWith(LKFilter.ToLower.ToLower) Or x.AccountNo.ToLower.StartsWith(LKFilter.ToLower.ToLower)).Take(EnsembleViewModel.LookupTakeNo).OrderBy(Function(x) x.SortName)
+            Or x.PostCode.ToLower.StartsWith(LKFilter.ToLower.ToLower) Or x.AccountNo.ToLower.StartsWith(LKFilter.ToLower.ToLower)).OrderBy(Function(x) x.SortName).Take(EnsembleViewModel.LookupTakeNo)
         End If
     End Function
 
