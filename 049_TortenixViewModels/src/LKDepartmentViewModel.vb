@@ -95,7 +95,9 @@ Public Class LKDepartmentViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
         Dim _ModifiedItem As LKDepartmentViewModel = (From LK In vmLK Where LK.ID = ID).FirstOrDefault
 
-        _ModifiedItem.LookupChanged("")
+        If _ModifiedItem IsNot Nothing Then
+            _ModifiedItem.LookupChanged("")
+        End If
     End Sub
 
 #End Region
