@@ -9,20 +9,27 @@ Public Class LKDiaryViewModelCollection
 
 #Region "Properties"
     Private m_vmLK As ObservableCollection(Of LKDiaryViewModel)
+    Private m_LoadingFilter As String
     Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKDiaryViewModel)
         Get
             Try
                 If vmLK Is Nothing Then
                     If LoadLargeTableLKRecords() = False Then
                         ' Get the LK list when vmLK is Nothing only if we have a LookupFilter
-                        If LKFilter.Length >= 3 Then
+                        Dim filter As String = LKFilter
+                        If filter.Length >= 3 AndAlso filter <> m_LoadingFilter Then
+                            m_LoadingFilter = filter
                             ' The getter does not wait for the load; vmFilteredLK is raised again
                             ' when it finishes so bindings read the new list.
                             Task.Run(Async Function()
                                          ' Quotes are doubled so an apostrophe in the filter stays
                                          ' inside the string literal; the trailing % matches
                                          ' owners that start with the filter text.
-                                         Await LoadLookupItemsAsync("Owner like '" & LKFilter.Replace("'", "''") & "%'", False)
+                                         Try
+                                             Await LoadLookupItemsAsync("Owner like '" & filter.Replace("'", "''") & "%'", False)
+                                         Finally
+                                             If m_LoadingFilter = filter Then m_LoadingFilter = Nothing
+                                         End Try
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(continueOnCapturedContext:=False)
                         End If
@@ -78,7 +85,9 @@ Public Class LKDiaryViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If vmLK Is Nothing Then Exit Sub
         Dim LKvm = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        If LKvm Is Nothing Then Exit Sub
         Dim LookupString As String = ""
         LKvm.LookupChanged(LookupString)
     End Sub
