@@ -89,7 +89,7 @@ Public Class LKDiscountCodeViewModelCollection
 #Region "Lookups"
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
     Dim RefLK = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-    RefLK.LookupChanged("")
+    If RefLK IsNot Nothing Then RefLK.LookupChanged("")
   End Sub
 
 #End Region
