@@ -3,6 +3,8 @@ Imports System.Collections.ObjectModel
 Partial Public Class LKErrorLogViewModelCollection
     Inherits Tortenix.ViewModels.LKBaseViewModelCollection
 
+    Private m_LoadingFilter As String
+
     Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKErrorLogViewModel)
         Get
             Try
@@ -11,22 +13,32 @@ Partial Public Class LKErrorLogViewModelCollection
                     If LoadLargeTableLKRecords() = False Then
                         ' The server is only queried once three or more characters are typed;
                         ' until then the getter returns Nothing.
-                        If LKFilter.Length >= 3 Then
-                            Task.Run(Async Function()
+                        Dim filter As String = LKFilter
+                        If filter.Length >= 3 AndAlso filter <> m_LoadingFilter Then
+                            m_LoadingFilter = filter
+                            Dim LoadTask As Func(Of Task) = Async Function()
+                                         ' The load starts after the getter has returned, so its
+                                         ' change notices are not raised while the getter runs.
+                                         Await Task.Yield()
+                                         Try
                                          ' Quotes are doubled so the typed text stays inside the
                                          ' SQL string literal, and the trailing % makes it a
                                          ' prefix match on the description.
-                                         Await LoadLookupItemsAsync("ErrorLogDsc like '" & LKFilter.Replace("'", "''") & "%'", False)
-                                         ' The load finishes on another thread, so the property is
+                                         Await LoadLookupItemsAsync("ErrorLogDsc like '" & filter.Replace("'", "''") & "%'", False)
+                                         ' The load finishes after the getter has returned, so the property is
                                          ' announced again to make the list re-read the filled
                                          ' vmLK.
                                          RaisePropertyChanged("vmFilteredLK")
-                                     End Function).ConfigureAwait(False)
+                                         Finally
+                                             If m_LoadingFilter = filter Then m_LoadingFilter = Nothing
+                                         End Try
+                                     End Function
+                            LoadTask.Invoke()
                         End If
                     End If
                     Return Nothing
                 End If
-                Dim FilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim FilteredList As IEnumerable(Of LKErrorLogViewModel) = GetFilteredLKList()
                 ' A filtered list is returned as is, without the archive filter or LookupTakeNo
                 ' limit below.
                 If FilteredList IsNot Nothing Then Return FilteredList
@@ -36,7 +48,7 @@ Partial Public Class LKErrorLogViewModelCollection
                     Return vmLK.Where(Function(x) x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
                 End If
             Catch ex As Exception
-
+                System.Diagnostics.Debug.WriteLine(ex.ToString())
             End Try
             Return Nothing
         End Get
@@ -109,7 +121,7 @@ Partial Public Class LKErrorLogViewModelCollection
     Public Overrides Function GetFilteredLKList() As IEnumerable(Of Core.ViewModels.LKBaseViewModel)
         If LKFilter = "" Then
             Return vmLK.OrderByDescending(Function(x) x.DateTimeStamp)
-        ElseIf LKFilter.Substring(2, 1) = "-" Then
+        ElseIf LKFilter.Length > 2 AndAlso LKFilter.Substring(2, 1) = "-" Then
             Return vmLK.Where(Function(x) x.DateTimeStamp.ToShortDateString.StartsWith(LKFilter.ToLower)).OrderByDescending(Function(x) x.DateTimeStamp)
         ElseIf LKFilter.Substring(0, 1) = "*" Then
             ' The leading '*' is dropped, so "*disk" keeps descriptions containing "disk"
