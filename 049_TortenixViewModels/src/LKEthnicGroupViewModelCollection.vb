@@ -76,7 +76,7 @@ Public Class LKEthnicGroupViewModelCollection : Inherits LKBaseViewModelCollecti
   End Sub
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
     Dim LK As LKEthnicGroupViewModel = vmLK.Where(Function(x) x.ID = ID).FirstOrDefault
-    LK.LookupChanged()
+    If LK IsNot Nothing Then LK.LookupChanged()
   End Sub
   Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
     Dim DP As New EthnicGroupProxy
