@@ -20,12 +20,16 @@ Public Class LKEventDelegateExtraViewModelCollection
                 If vmLK Is Nothing Then
                     If Not Me.LoadLargeTableLKRecords Then
                         If LKFilter.Length >= 3 Then
+                            Dim Filter As String = Me.LKFilter
                             Task.Run(Async Function()
                                          ' Quotes are doubled so the typed text stays inside
                                          ' the literal, and the trailing % makes it a prefix
                                          ' match. For example, O'Br becomes EventExtra like
                                          ' 'O''Br%'.
-                                         Await Me.LoadLookupItemsAsync("EventExtra like '" & Me.LKFilter.Replace("'", "''") & "%'")
+                                         Await Me.LoadLookupItemsAsync("EventExtra like '" & Filter.Replace("'", "''") & "%'")
+                                         ' Items loaded for a filter that has since changed are
+                                         ' dropped, so the next read loads for the current filter.
+                                         If Filter <> Me.LKFilter Then Me.vmLK = Nothing
                                          Me.RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
@@ -90,7 +94,7 @@ Public Class LKEventDelegateExtraViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Me.vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        Me.vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged() 'Respond to changes in LKFilter
