@@ -1576,9 +1576,9 @@ Public Class LKEventDelegateViewModel
     Public ReadOnly Property TransValue As Decimal Implements ILKEventDelegateViewModel.TransValue
         Get
             If Bootstrapper.isDesignMode OrElse LKEventDelegateModel Is Nothing Then Return 1
-            ' Unlike the other amounts, this reads .Value from the model's property, so a loaded
-            ' model must carry a TransValue. Design mode and a missing model skip that read.
-            Return LKEventDelegateModel.TransValue.Value
+            ' Unlike the other amounts, the model's property is nullable, so a loaded model
+            ' without a TransValue gives 0. Design mode and a missing model skip that read.
+            Return LKEventDelegateModel.TransValue.GetValueOrDefault()
         End Get
     End Property
 
@@ -1617,9 +1617,9 @@ Public Class LKEventDelegateViewModel
     Public ReadOnly Property PaidValue As Decimal Implements ILKEventDelegateViewModel.PaidValue
         Get
             If Bootstrapper.isDesignMode OrElse LKEventDelegateModel Is Nothing Then Return 1
-            ' Like TransValue, this reads .Value from the model, so a loaded model must carry a
-            ' PaidValue.
-            Return LKEventDelegateModel.PaidValue.Value
+            ' Like TransValue, the model's property is nullable, so a loaded model without a
+            ' PaidValue gives 0.
+            Return LKEventDelegateModel.PaidValue.GetValueOrDefault()
         End Get
     End Property
 
