@@ -14,6 +14,7 @@ Public Class LKEventDelegateViewModelCollection
 
 #Region "Properties"
     Private m_vmLK As ObservableCollection(Of LKEventDelegateViewModel)
+    Private m_LoadVersion As Integer
 #End Region
 
 #Region "Sub New"
@@ -47,7 +48,7 @@ Public Class LKEventDelegateViewModelCollection
                     ' Returns Nothing while a load may still be running.
                     Return Nothing
                 Else
-                    Dim RetVal As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim RetVal As IEnumerable(Of LKEventDelegateViewModel) = GetFilteredLKList()
                     ' A result from GetFilteredLKList is returned as it is, without the
                     ' archive and count limits below.
                     If RetVal IsNot Nothing Then Return RetVal
@@ -123,6 +124,7 @@ Public Class LKEventDelegateViewModelCollection
     Public Overrides Sub FilterChanged()
         ' Clearing the list makes the next read of vmFilteredLK start a load for the new
         ' filter.
+        System.Threading.Interlocked.Increment(m_LoadVersion)
         Me.vmLK = Nothing
         Return
     End Sub
@@ -134,8 +136,11 @@ Public Class LKEventDelegateViewModelCollection
 
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
+        Dim Version As Integer = m_LoadVersion
         Dim Proxy As EventDelegateProxy = New EventDelegateProxy
         Dim LKListContext As ServerLKModelListReplyContext(Of LKEventDelegateModel) = Await Proxy.EventDelegateLookupAsync(Predicate, UseMaster)
+        ' A load started before the filter last changed leaves the list as it is.
+        If Version <> m_LoadVersion Then Return LKListContext
 
         If LKListContext.Success = False Then
             ' A failed lookup still sets an empty list, so the getter does not reload for the
