@@ -20,12 +20,19 @@ Public Class LKEventExtraViewModelCollection
                 ' bindings read the loaded list.
                 If vmLK Is Nothing Then
                     If LoadLargeTableLKRecords() = False Then
-                        If LKFilter.Length >= 3 Then
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim loadFilter As String = LKFilter
+                            m_LoadingFilter = loadFilter
                             Task.Run(Async Function()
-                                         ' Doubling single quotes keeps the filter text inside the
-                                         ' string literal, and the trailing % makes this a prefix
-                                         ' match.
-                                         Await LoadLookupItemsAsync("EventExtraDsc like '" & LKFilter.Replace("'", "''") & "%'", False)
+                                         Try
+                                             ' Doubling single quotes keeps the filter text inside the
+                                             ' string literal, and the trailing % makes this a prefix
+                                             ' match.
+                                             Await LoadLookupItemsAsync("EventExtraDsc like '" & loadFilter.Replace("'", "''") & "%'", False)
+                                         Finally
+                                             If loadFilter = m_LoadingFilter Then m_LoadingFilter = Nothing
+                                         End Try
+                                         If loadFilter <> LKFilter Then vmLK = Nothing
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
@@ -71,6 +78,7 @@ Public Class LKEventExtraViewModelCollection
         End Set
     End Property
     Private m_vmLK As System.Collections.ObjectModel.ObservableCollection(Of LKEventExtraViewModel)
+    Private m_LoadingFilter As String
     ''' <summary>
     ''' List Changed
     ''' </summary>
@@ -90,7 +98,7 @@ Public Class LKEventExtraViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
