@@ -189,9 +189,9 @@ Public Class LKEventViewModel
 	Public ReadOnly Property StartDate As Date Implements ILKEventViewModel.StartDate
 		Get
 			If Bootstrapper.isDesignMode OrElse Me.LKEventModel Is Nothing Then
-				' The string becomes a Date through Visual Basic's implicit conversion, which
-				' parses it with the current culture.
-				Return "01-Jan-2000"
+				' The placeholder date is built from its year, month and day, so no culture is
+				' involved.
+				Return New Date(2000, 1, 1)
 			Else
 				Return Me.LKEventModel.StartDate
 			End If
@@ -234,7 +234,7 @@ Public Class LKEventViewModel
 	Public ReadOnly Property EndDate As Date Implements ILKEventViewModel.EndDate
 		Get
 			If Bootstrapper.isDesignMode OrElse Me.LKEventModel Is Nothing Then
-				Return "01-Jan-2000"
+				Return New Date(2000, 1, 1)
 			Else
 				Return Me.LKEventModel.EndDate
 			End If
@@ -1214,7 +1214,7 @@ Public Class LKEventViewModel
 	Public ReadOnly Property OpenDate As Date Implements ILKEventViewModel.OpenDate
 		Get
 			If Bootstrapper.isDesignMode OrElse Me.LKEventModel Is Nothing Then
-				Return "01-Jan-2000"
+				Return New Date(2000, 1, 1)
 			Else
 				Return Me.LKEventModel.OpenDate
 			End If
@@ -1254,7 +1254,7 @@ Public Class LKEventViewModel
 	Public ReadOnly Property CloseDate As Date Implements ILKEventViewModel.CloseDate
 		Get
 			If Bootstrapper.isDesignMode OrElse Me.LKEventModel Is Nothing Then
-				Return "01-Jan-2000"
+				Return New Date(2000, 1, 1)
 			Else
 				Return Me.LKEventModel.CloseDate
 			End If
@@ -1321,7 +1321,7 @@ Public Class LKEventViewModel
 	Public ReadOnly Property PaymentDueBy As Date Implements ILKEventViewModel.PaymentDueBy
 		Get
 			If Bootstrapper.isDesignMode OrElse Me.LKEventModel Is Nothing Then
-				Return "01-Jan-2000"
+				Return New Date(2000, 1, 1)
 			Else
 				Return Me.LKEventModel.PaymentDueBy
 			End If
