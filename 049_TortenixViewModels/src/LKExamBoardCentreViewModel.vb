@@ -90,12 +90,12 @@ Public Class LKExamBoardCentreViewModelCollection
     End Sub
 
     ''' <summary>
-    ''' The ID must belong to an item in vmLK; FirstOrDefault yields Nothing otherwise.
+    ''' An ID that does not belong to an item in vmLK is ignored, since FirstOrDefault yields Nothing.
     ''' </summary>
     Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
 
         Dim TheLK = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-        TheLK.LookupChanged()
+        If TheLK IsNot Nothing Then TheLK.LookupChanged()
 
     End Sub
 #End Region
