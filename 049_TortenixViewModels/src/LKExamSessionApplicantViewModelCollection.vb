@@ -30,7 +30,7 @@ Public Class LKExamSessionApplicantViewModelCollection
                     End If
                     Return Nothing
                 Else
-                    Dim mFilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim mFilteredList As IEnumerable(Of LKExamSessionApplicantViewModel) = GetFilteredLKList()
                     If mFilteredList IsNot Nothing Then
                         Return mFilteredList
                     Else
@@ -71,7 +71,7 @@ Public Class LKExamSessionApplicantViewModelCollection
 
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
     Public Overrides Sub FilterChanged()
         ' Clearing the list makes the next read of vmFilteredLK load again with the new filter.
@@ -108,7 +108,7 @@ Public Class LKExamSessionApplicantViewModelCollection
     ''' </summary>
     Public Sub SetSelected(ByVal Index As Integer)
         If Index = -1 Then
-            CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem And x.Archive = False).FirstOrDefault
+            CurrentLKModel = vmFilteredLK?.Where(Function(x) x.ShowItem And x.Archive = False).FirstOrDefault
         Else
             CurrentLKModel = vmFilteredLK(Index)
         End If
