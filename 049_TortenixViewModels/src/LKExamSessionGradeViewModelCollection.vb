@@ -13,14 +13,22 @@ Public Class LKExamSessionGradeViewModelCollection
                     If Not LoadLargeTableLKRecords() Then
                         ' Below three characters no server query runs and the getter returns
                         ' Nothing.
-                        If LKFilter.Length >= 3 Then
+                        Dim sFilter As String = LKFilter
+                        If LKFilter.Length >= 3 AndAlso sFilter <> m_LoadingFilter Then
+                            m_LoadingFilter = sFilter
                             ' The load runs in the background, so this read returns Nothing
                             ' and bindings re-read once the change is raised.
                             Task.Run(Async Function()
-                                         ' Doubling quotes keeps a typed apostrophe inside the
-                                         ' literal, and the trailing % makes this a prefix
-                                         ' match.
-                                         Await LoadLookupItemsAsync("ExamSession like '" & LKFilter.Replace("'", "''") & "%'", False)
+                                         Try
+                                             ' Doubling quotes keeps a typed apostrophe inside the
+                                             ' literal, and the trailing % makes this a prefix
+                                             ' match.
+                                             Await LoadLookupItemsAsync("ExamSession like '" & sFilter.Replace("'", "''") & "%'", False)
+                                         Finally
+                                             If m_LoadingFilter = sFilter Then m_LoadingFilter = Nothing
+                                         End Try
+                                         ' A result for a filter that has since changed is dropped.
+                                         If sFilter <> LKFilter Then vmLK = Nothing
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
@@ -28,7 +36,7 @@ Public Class LKExamSessionGradeViewModelCollection
                     Return Nothing
                 Else
                     'Return filtered List
-                    Dim FilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim FilteredList As IEnumerable(Of LKExamSessionGradeViewModel) = GetFilteredLKList()
                     ' A non-null result from GetFilteredLKList bypasses the archive filter and
                     ' the take limit.
                     If FilteredList IsNot Nothing Then Return FilteredList
@@ -71,6 +79,7 @@ Public Class LKExamSessionGradeViewModelCollection
     End Function
     Private Sub ListChanged(sender As Object, e As EventArgs)
     End Sub
+    Private m_LoadingFilter As String
     Private m_vmLK As ObservableCollection(Of LKExamSessionGradeViewModel)
     Public Property vmLK As ObservableCollection(Of LKExamSessionGradeViewModel)
         Get
@@ -92,7 +101,7 @@ Public Class LKExamSessionGradeViewModelCollection
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
     Public Overrides Sub FilterChanged()
         ' Clearing the list makes the next read of vmFilteredLK query the server again with
