@@ -54,7 +54,7 @@ Public Class LKGroupEquipmentOrderViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim lkViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-        lkViewModel.LookupChanged("") 'We use LookupChanged to invoke
+        If lkViewModel IsNot Nothing Then lkViewModel.LookupChanged("") 'We use LookupChanged to invoke
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
