@@ -89,7 +89,7 @@ Public Class LKGroupEquipmentViewModelCollection
 
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
     Dim s As LKGroupEquipmentViewModel = vmLK.Where(Function(LK As LKGroupEquipmentViewModel) LK.ID = ID).FirstOrDefault
-    s.LookupChanged("")
+    If s IsNot Nothing Then s.LookupChanged("")
   End Sub
 
 #End Region 'Refresh List
