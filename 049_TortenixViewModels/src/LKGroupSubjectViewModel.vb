@@ -65,8 +65,13 @@ Public Class LKGroupSubjectViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
         ' The search runs over the full loaded list, so an entry hidden by the current filter is
         ' still refreshed.
+        If Me.vmLK Is Nothing Then
+            Return
+        End If
         Dim vmLK As LKGroupSubjectViewModel = (From LK As LKGroupSubjectViewModel In Me.vmLK Where LK.ID = ID).FirstOrDefault
-        vmLK.LookupChanged("")
+        If vmLK IsNot Nothing Then
+            vmLK.LookupChanged("")
+        End If
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
