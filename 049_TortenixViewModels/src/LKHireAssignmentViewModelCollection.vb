@@ -24,7 +24,7 @@ Public Class LKHireAssignmentViewModelCollection
                     End If
                     Return Nothing
                 Else
-                    Dim _filtered As IEnumerable(Of LKContactViewModel) = Nothing
+                    Dim _filtered As IEnumerable(Of LKHireAssignmentViewModel) = Nothing
                     _filtered = GetFilteredLKList()
                     If _filtered IsNot Nothing Then
                         Return _filtered
@@ -75,8 +75,11 @@ Public Class LKHireAssignmentViewModelCollection
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If vmLK Is Nothing Then Return
         Dim m_fLVM As LKHireAssignmentViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-        m_fLVM.LookupChanged("")
+        If m_fLVM IsNot Nothing Then
+            m_fLVM.LookupChanged("")
+        End If
     End Sub
     Public Overrides Sub FilterChanged()
         ' Clearing vmLK makes the next read of vmFilteredLK load again.
