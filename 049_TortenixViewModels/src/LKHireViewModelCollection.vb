@@ -85,7 +85,7 @@ Public Class LKHireViewModelCollection
                     End If
                     Return Nothing
                 Else
-                    Dim y As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim y As IEnumerable(Of LKHireViewModel) = GetFilteredLKList()
                     If y IsNot Nothing Then
                         Return y
                     Else
