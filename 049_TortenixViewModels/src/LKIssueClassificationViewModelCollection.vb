@@ -78,7 +78,8 @@ Public Class LKIssueClassificationViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        Dim item As LKIssueClassificationViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        If item IsNot Nothing Then item.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
