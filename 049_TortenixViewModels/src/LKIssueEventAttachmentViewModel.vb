@@ -27,7 +27,7 @@ Public Class LKIssueEventAttachmentViewModelCollection
           End If
           Return Nothing
         End If
-        Dim LookupList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+        Dim LookupList As IEnumerable(Of LKIssueEventAttachmentViewModel) = GetFilteredLKList()
         ' A non-Nothing list from GetFilteredLKList is returned as is, without the archive check
         ' or the LookupTakeNo limit.
         If Not LookupList Is Nothing Then
@@ -86,8 +86,9 @@ Public Class LKIssueEventAttachmentViewModelCollection
   End Sub
 
   Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
+    If vmLK Is Nothing Then Return
     Dim LK = (From L In vmLK Where L.ID = ID).FirstOrDefault
-    LK.LookupChanged("")
+    If LK IsNot Nothing Then LK.LookupChanged("")
   End Sub
 
   Public Overrides Sub FilterChanged()
