@@ -29,7 +29,7 @@ Public Class LKIssueEventViewModelCollection
 					Return Nothing
 				End If
 				' A search result wins over the archive rule and the LookupTakeNo cap.
-				Dim vmSearchLKList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+				Dim vmSearchLKList As IEnumerable(Of LKIssueEventViewModel) = GetFilteredLKList()
 				If vmSearchLKList IsNot Nothing Then
 					Return vmSearchLKList
 				End If
@@ -75,8 +75,8 @@ Public Class LKIssueEventViewModelCollection
 	End Sub
 
 	Public Overrides Sub RefreshModifiedItem(ID As Guid)
-		Dim LK As LKIssueEventViewModel = vmLK.Where(Function(x) x.ID = ID).FirstOrDefault
-		LK.LookupChanged()
+		Dim LK As LKIssueEventViewModel = vmLK?.Where(Function(x) x.ID = ID).FirstOrDefault
+		If LK IsNot Nothing Then LK.LookupChanged()
 	End Sub
 
 
