@@ -13,6 +13,7 @@ Public Class LKIssueViewModelCollection
     Inherits LKBaseViewModelCollection
 
     Private m_vmLK As ObservableCollection(Of LKIssueViewModel)
+    Private m_LoadingFilter As String
 
     ''' <summary>
     ''' This is collection is updated via data searches and can be different than the downloaded collection
@@ -30,12 +31,20 @@ Public Class LKIssueViewModelCollection
                     If LoadLargeTableLKRecords() = False Then
                         ' Fewer than three typed characters start no search; for example "ab"
                         ' leaves the list empty.
-                        If (LKFilter.Length >= 3) Then
+                        If (LKFilter.Length >= 3) AndAlso (LKFilter <> m_LoadingFilter) Then
+                            Dim loadFilter As String = LKFilter
+                            m_LoadingFilter = loadFilter
                             Task.Run(Async Function()
                                          ' Each quote is doubled so the typed text stays
                                          ' inside the literal (O'Brien becomes O''Brien); the
                                          ' trailing % makes this a prefix match.
-                                         Await LoadLookupItemsAsync("IssueSummary like '" & Replace(LKFilter, "'", "''") & "%'")
+                                         Try
+                                             Await LoadLookupItemsAsync("IssueSummary like '" & Replace(loadFilter, "'", "''") & "%'")
+                                         Finally
+                                             If (m_LoadingFilter = loadFilter) Then m_LoadingFilter = Nothing
+                                         End Try
+
+                                         If (LKFilter <> loadFilter) Then vmLK = Nothing
 
                                          Me.RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
@@ -47,7 +56,7 @@ Public Class LKIssueViewModelCollection
                 End If
 
                 'Check to see if in the collection
-                Dim vmResult As IEnumerable(Of LKContactViewModel) = GetFilteredLKList
+                Dim vmResult As IEnumerable(Of LKIssueViewModel) = GetFilteredLKList
 
                 ' A result from GetFilteredLKList takes precedence over the default list.
                 If (vmResult IsNot Nothing) Then
@@ -107,21 +116,29 @@ Public Class LKIssueViewModelCollection
     ''' </summary>
     Public Sub SetSelected(Index As Integer)
 
+        ' A filter change during a load leaves no list to select from.
+        Dim items As IEnumerable(Of LKIssueViewModel) = vmFilteredLK
+        If (items Is Nothing) Then Exit Sub
+
         ' -1 picks the first shown, non-archived item, or Nothing if none qualifies.
         If (Index = -1) Then
 
             'Set to the introduction row
-            CurrentLKModel = (From src In vmFilteredLK Where src.ShowItem = True And src.Archive = False).FirstOrDefault
+            CurrentLKModel = (From src In items Where src.ShowItem = True And src.Archive = False).FirstOrDefault
         Else
-            CurrentLKModel = vmFilteredLK(Index)
+            CurrentLKModel = items(Index)
         End If
 
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
-        Call (From LK In vmLK _
-         Where LK.ID = ID).FirstOrDefault.LookupChanged("")
+        Dim lkList As ObservableCollection(Of LKIssueViewModel) = vmLK
+        If (lkList Is Nothing) Then Exit Sub
+
+        Dim lkItem As LKIssueViewModel = (From LK In lkList _
+         Where LK.ID = ID).FirstOrDefault
+        If (lkItem IsNot Nothing) Then lkItem.LookupChanged("")
 
     End Sub
 
@@ -138,23 +155,26 @@ Public Class LKIssueViewModelCollection
         Dim prx As New IssueProxy
         issResult = Await prx.IssueLookupAsync(Predicate, UseMaster)
 
+        ' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+        Dim newLK As New ObservableCollection(Of LKIssueViewModel)
+
         If issResult.Success = False Then
 
             ' A failed load still sets an empty collection, so vmFilteredLK does not start
             ' another load on its next read.
-            vmLK = New ObservableCollection(Of LKIssueViewModel)
+            vmLK = newLK
 
         Else
 
             'Add the Items
-            vmLK = New ObservableCollection(Of LKIssueViewModel)
-
             For Each lkm In issResult.ModelList
                 Dim vmLKItem As New LKIssueViewModel
                 vmLKItem.LKIssueModel = lkm
                 vmLKItem.ParentCollection = Me
-                vmLK.Add(vmLKItem)
+                newLK.Add(vmLKItem)
             Next
+
+            vmLK = newLK
 
         End If
 
@@ -163,7 +183,7 @@ Public Class LKIssueViewModelCollection
         Me.RaisePropertyChanged("vmFilteredLK")
 
         'Ensure that there is always an item selected
-        If vmLK.Count > 0 Then
+        If newLK.Count > 0 Then
             SetSelected(-1)
         End If
 
