@@ -78,7 +78,7 @@ Public Class LKLearningDurationViewModelCollection
 
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
     Dim radioLK = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-    radioLK.LookupChanged("")
+    If radioLK IsNot Nothing Then radioLK.LookupChanged("")
   End Sub
 
   Public Overrides Function GetFilteredLKList() As IEnumerable(Of LKBaseViewModel)
