@@ -75,7 +75,7 @@ Public Class LKLearningMethodViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim lk As LKLearningMethodViewModel = vmLK.Where(Function(p) p.ID = ID).FirstOrDefault
-        lk.LookupChanged("")
+        If lk IsNot Nothing Then lk.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
