@@ -69,7 +69,10 @@ Public Class LKPayScalePointViewModelCollection
 
 #Region "Overridden functions"
     Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        Dim ModifiedLK As LKPayScalePointViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        If ModifiedLK IsNot Nothing Then
+            ModifiedLK.LookupChanged("")
+        End If
     End Sub
 #End Region
 
