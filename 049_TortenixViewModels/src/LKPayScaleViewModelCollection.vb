@@ -93,7 +93,7 @@ Public Class LKPayScaleViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
         Dim LK = vmLK.Where(Function(x) x.ID = ID).FirstOrDefault()
-        LK.LookupChanged("")
+        If LK IsNot Nothing Then LK.LookupChanged("")
     End Sub
 #End Region
 
