@@ -84,7 +84,7 @@ Public Class LKPersonaViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
         ' Only the first item with a matching ID is refreshed.
         Dim LKM As LKPersonaViewModel = vmLK.Where(Function(LK As LKPersonaViewModel) LK.ID = ID).FirstOrDefault
-        LKM.LookupChanged("")
+        If LKM IsNot Nothing Then LKM.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
