@@ -64,7 +64,7 @@ Public Class LKProductLicenceViewModelCollection
 #Region "Comms"
     Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
         Dim LKM As LKProductLicenceViewModel = vmLK.Where(Function(LK As LKProductLicenceViewModel) LK.ID = ID).FirstOrDefault
-        LKM.LookupChanged("")
+        If LKM IsNot Nothing Then LKM.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
