@@ -96,7 +96,7 @@ Public Class LKProductViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
         Dim LK As ViewModels.LKProductViewModel = (From i As LKProductViewModel In vmLK Where i.ID = ID).FirstOrDefault
-        LK.LookupChanged()
+        If Not LK Is Nothing Then LK.LookupChanged()
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
