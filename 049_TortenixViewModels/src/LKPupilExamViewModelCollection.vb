@@ -73,7 +73,7 @@ Public Class LKPupilExamViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
         Dim Model = (From LK In vmLK Where LK.ID = ID).FirstOrDefault
-        Model.LookupChanged()
+        If Model IsNot Nothing Then Model.LookupChanged()
 
     End Sub
 
