@@ -30,7 +30,7 @@ Public Class LKPupilSchoolViewModelCollection
                     End If
                     Return Nothing
                 End If
-                Dim FilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim FilteredList As IEnumerable(Of LKPupilSchoolViewModel) = GetFilteredLKList()
                 If FilteredList IsNot Nothing Then
                     Return FilteredList
                 End If
@@ -66,17 +66,20 @@ Public Class LKPupilSchoolViewModelCollection
     End Sub
 
     Public Sub SetSelected(Index As Integer)
+        ' A filter change during a load leaves no list to select from.
+        Dim Items = vmFilteredLK
+        If Items Is Nothing Then Return
         If Index = -1 Then
-            Me.CurrentLKModel = vmFilteredLK.Where(Function(x) (x.ShowItem And x.Archive = False)).FirstOrDefault
+            Me.CurrentLKModel = Items.Where(Function(x) (x.ShowItem And x.Archive = False)).FirstOrDefault
         Else
             ' Index counts into the filtered, capped list, not into vmLK.
-            CurrentLKModel = vmFilteredLK(Index)
+            CurrentLKModel = Items(Index)
         End If
     End Sub
 #End Region
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim LK = vmLK.Where(Function(x) (x.ID = ID)).FirstOrDefault
-        LK.LookupChanged()
+        Dim LK = vmLK?.Where(Function(x) (x.ID = ID)).FirstOrDefault
+        If LK IsNot Nothing Then LK.LookupChanged()
     End Sub
     Public Overrides Sub FilterChanged()
         ' Clearing the list makes the next read of vmFilteredLK start a search with the new
@@ -95,20 +98,21 @@ Public Class LKPupilSchoolViewModelCollection
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
         Dim PupilSchoolProxy As New PupilSchoolProxy
         Dim vmList = Await PupilSchoolProxy.PupilSchoolLookupAsync(Predicate, UseMaster)
+        Dim LoadedList As New ObservableCollection(Of LKPupilSchoolViewModel)
         If vmList.Success Then
-            vmLK = New ObservableCollection(Of LKPupilSchoolViewModel)
             For Each LK In vmList.ModelList
                 Dim vm As New LKPupilSchoolViewModel With {.LKPupilSchoolModel = LK, .ParentCollection = Me}
-                vmLK.Add(vm)
+                LoadedList.Add(vm)
             Next
+            vmLK = LoadedList
         Else
             ' A failed lookup still leaves an empty, non-Nothing list, so no new search starts
             ' until the filter changes.
-            vmLK = New ObservableCollection(Of LKPupilSchoolViewModel)
+            vmLK = LoadedList
         End If
         RaisePropertyChanged("vmFilteredLK")
         ' Auto-selection runs only when something was loaded.
-        If vmLK.Count > 0 Then
+        If LoadedList.Count > 0 Then
             SetSelected(-1)
         End If
         Return vmList
