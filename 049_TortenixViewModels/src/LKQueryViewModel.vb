@@ -53,6 +53,7 @@ Public Class LKQueryViewModelCollection
                         ret = vmLK.Where(Function(x) x.QueryDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
                     End If
                 End If
+                ret = ret.ToList()
 
             Catch ex As Exception
                 Return Nothing
