@@ -32,9 +32,9 @@ Public Class LKRegisterKeyViewModelCollection
                     End If
                 Else
                     If EnsembleViewModel.IncludeArchive Then
-                        Return vmLK.Where(Function(x) x.RegisterKeyDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.RegisterKeyDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     Else
-                        Return vmLK.Where(Function(x) x.RegisterKeyDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.RegisterKeyDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     End If
                 End If
             Catch ex As Exception
