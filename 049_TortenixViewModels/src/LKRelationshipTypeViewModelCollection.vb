@@ -96,7 +96,8 @@ Public Class LKRelationshipTypeViewModelCollection
 
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        Dim ModifiedItem As LKRelationshipTypeViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        If ModifiedItem IsNot Nothing Then ModifiedItem.LookupChanged("")
 
     End Sub
 #End Region
