@@ -101,7 +101,7 @@ Public Class LKRemissionViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
 
         Dim _LK As LKRemissionViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-        _LK.LookupChanged("")
+        If _LK IsNot Nothing Then _LK.LookupChanged("")
 
     End Sub
 
