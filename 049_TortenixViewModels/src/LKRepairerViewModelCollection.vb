@@ -65,7 +65,8 @@ Public Class LKRepairerViewModelCollection
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged()
+        Dim LItem As LKRepairerViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        If Not LItem Is Nothing Then LItem.LookupChanged()
     End Sub
 
 #End Region
