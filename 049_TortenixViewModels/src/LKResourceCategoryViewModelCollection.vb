@@ -36,10 +36,10 @@ Public Class LKResourceCategoryViewModelCollection
                     ' LKFilter.
                     If EnsembleViewModel.IncludeArchive Then
                         Return vmLK.Where(
-                            Function(x) x.ResourceCategoryDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                            Function(x) x.ResourceCategoryDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     Else
                         Return vmLK.Where(
-                            Function(x) x.ResourceCategoryDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
+                            Function(x) x.ResourceCategoryDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     End If
                 End If
 
@@ -91,8 +91,8 @@ Public Class LKResourceCategoryViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim LK = Me.vmLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        LK.LookupChanged()
+        Dim LK = Me.vmLK?.Where(Function(x) x.ID = ID).FirstOrDefault
+        LK?.LookupChanged()
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
