@@ -69,8 +69,9 @@ Public Class LKSMSPriceViewModelCollection
   End Sub
 
   Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
+    If Me.vmLK Is Nothing Then Return
     Dim LK = Me.vmLK.Where(Function(x) x.ID = ID).FirstOrDefault
-    LK.LookupChanged()
+    If LK IsNot Nothing Then LK.LookupChanged()
   End Sub
 
   Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional ByVal UseMaster As Boolean = False) As Task(Of ServerReplyContext)
