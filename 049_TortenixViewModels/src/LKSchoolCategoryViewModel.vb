@@ -84,10 +84,11 @@ Public Class LKSchoolCategoryViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If vmLK Is Nothing Then Return
         Dim R As LKSchoolCategoryViewModel = vmLK.Where(Function(LK) LK.ID = ID) _
                 .FirstOrDefault
 
-        R.LookupChanged("")
+        If R IsNot Nothing Then R.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
