@@ -79,7 +79,8 @@ Public Class LKSchoolTypeViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        Dim Item As LKSchoolTypeViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        If Item IsNot Nothing Then Item.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
