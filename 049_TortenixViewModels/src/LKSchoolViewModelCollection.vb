@@ -14,14 +14,21 @@ Public Class LKSchoolViewModelCollection
                     If Not LoadLargeTableLKRecords() Then
                         ' The server is only asked once at least 3 characters are typed. Shorter
                         ' input leaves the list unloaded.
-                        If LKFilter.Length >= 3 Then
+                        ' Reads made while a search for the same filter is running start no other.
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
                             ' The load runs without being awaited. The change notice afterwards
                             ' makes the UI read this property again.
+                            Dim Filter As String = LKFilter
+                            m_LoadingFilter = Filter
                             Task.Run(Async Function()
                                          ' Single quotes are doubled so the typed text stays
                                          ' inside the string literal, and the trailing % makes
                                          ' this a name-start match.
-                                         Await LoadLookupItemsAsync("ContactName like '" & LKFilter.Replace("'", "''") & "%'")
+                                         Try
+                                             Await LoadLookupItemsAsync("ContactName like '" & Filter.Replace("'", "''") & "%'")
+                                         Finally
+                                             If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                         End Try
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
@@ -29,7 +36,7 @@ Public Class LKSchoolViewModelCollection
                     ' Nothing means the list is not loaded yet, so callers must allow for it.
                     Return Nothing
                 End If
-                Dim FilteredResults As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim FilteredResults As IEnumerable(Of LKSchoolViewModel) = TryCast(GetFilteredLKList(), IEnumerable(Of LKSchoolViewModel))
 
                 If FilteredResults IsNot Nothing Then Return FilteredResults
                 If EnsembleViewModel.IncludeArchive Then
@@ -44,6 +51,7 @@ Public Class LKSchoolViewModelCollection
     End Property
     'Used to store the source list for the lookup
     Private m_vmLK As ObservableCollection(Of LKSchoolViewModel)
+    Private m_LoadingFilter As String
 
     Public Property vmLK As ObservableCollection(Of LKSchoolViewModel)
         Get
@@ -86,16 +94,18 @@ Public Class LKSchoolViewModelCollection
 
     Public Sub SetSelected(Index As Integer)
         ' An index of -1 picks the first entry that is shown and not archived.
+        Dim items = vmFilteredLK
+        If items Is Nothing Then Return
         If Index = -1 Then
-            CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem And Not x.Archive).FirstOrDefault
+            CurrentLKModel = items.Where(Function(x) x.ShowItem And Not x.Archive).FirstOrDefault
         Else
-            CurrentLKModel = vmFilteredLK.ElementAtOrDefault(Index)
+            CurrentLKModel = items.ElementAtOrDefault(Index)
         End If
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim rvItem = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-        rvItem.LookupChanged("")
+        Dim rvItem = vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        rvItem?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
