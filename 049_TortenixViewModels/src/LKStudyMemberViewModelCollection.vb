@@ -20,18 +20,22 @@ Public Class LKStudyMemberViewModelCollection
                         If LKFilter.Length >= 3 Then
                             ' The load runs in the background. This read returns Nothing, and the
                             ' list is raised again once the items arrive.
+                            Dim RequestedFilter As String = LKFilter
                             Task.Run(Async Function()
                                          ' Single quotes are doubled so the typed text stays
                                          ' inside the LIKE prefix, e.g. O'Br becomes Study like
                                          ' 'O''Br%'.
-                                         Await Me.LoadLookupItemsAsync("Study like '" & Me.LKFilter.Replace("'", "''") & "%'", False)
+                                         Await Me.LoadLookupItemsAsync("Study like '" & RequestedFilter.Replace("'", "''") & "%'", False)
+                                         If RequestedFilter <> Me.LKFilter Then
+                                             vmLK = Nothing
+                                         End If
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
                     End If
                     Return Nothing
                 End If
-                Dim FilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim FilteredList As IEnumerable(Of LKStudyMemberViewModel) = GetFilteredLKList()
                 If FilteredList IsNot Nothing Then
                     Return FilteredList
                 End If
@@ -79,8 +83,8 @@ Public Class LKStudyMemberViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
         Dim LKVM As LKStudyMemberViewModel
-        LKVM = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-        LKVM.LookupChanged("")
+        LKVM = vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        LKVM?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
