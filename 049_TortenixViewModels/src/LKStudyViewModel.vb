@@ -164,7 +164,7 @@ Public Class LKStudyViewModel
 
     Public ReadOnly Property StartDate As Date Implements ILKStudyViewModel.StartDate
         Get
-            If Bootstrapper.isDesignMode OrElse LKStudyModel Is Nothing Then Return CDate("01-Jan-2000") Else Return LKStudyModel.StartDate
+            If Bootstrapper.isDesignMode OrElse LKStudyModel Is Nothing Then Return New Date(2000, 1, 1) Else Return LKStudyModel.StartDate
         End Get
     End Property
 
@@ -211,7 +211,7 @@ Public Class LKStudyViewModel
 
     Public ReadOnly Property EndDate As Date Implements ILKStudyViewModel.EndDate
         Get
-            If Bootstrapper.isDesignMode OrElse LKStudyModel Is Nothing Then Return CDate("01-Jan-2000") Else Return LKStudyModel.EndDate
+            If Bootstrapper.isDesignMode OrElse LKStudyModel Is Nothing Then Return New Date(2000, 1, 1) Else Return LKStudyModel.EndDate
         End Get
     End Property
 
@@ -375,7 +375,7 @@ Public Class LKStudyViewModel
 
     Public ReadOnly Property PaymentDueBy As Date Implements ILKStudyViewModel.PaymentDueBy
         Get
-            If Bootstrapper.isDesignMode OrElse LKStudyModel Is Nothing Then Return CDate("01-Jan-2000") Else Return LKStudyModel.PaymentDueBy
+            If Bootstrapper.isDesignMode OrElse LKStudyModel Is Nothing Then Return New Date(2000, 1, 1) Else Return LKStudyModel.PaymentDueBy
         End Get
     End Property
 
