@@ -86,7 +86,8 @@ Public Class LKStudyViewModelCollection
 
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Me.vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        Dim oLK = Me.vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        If oLK IsNot Nothing Then oLK.LookupChanged("")
 
     End Sub
 
