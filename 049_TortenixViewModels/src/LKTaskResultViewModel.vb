@@ -103,9 +103,10 @@ Public Class LKTaskResultViewModelCollection
   ''' refreshed.
   ''' </summary>
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
+    If vmLK Is Nothing Then Return
     Dim Item = (From LK In vmLK
                 Where LK.ID = ID).FirstOrDefault
-    Item.LookupChanged()
+    If Item IsNot Nothing Then Item.LookupChanged()
   End Sub
 
   ''' <summary>
