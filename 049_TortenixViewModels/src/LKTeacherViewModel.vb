@@ -1856,9 +1856,12 @@ Public Class LKTeacherViewModel
     ''' Builds the upper-case initials from the model's first and last names.
     ''' </summary>
     Public Overrides Function GetAbbrv() As String
-        ' Expects LKTeacherModel to be set before the call. It reads the model directly, so design
+        ' Returns "*" when LKTeacherModel is Nothing. It reads the model directly, so design
         ' mode and the placeholders of the value properties play no part here. VB's <> treats
         ' Nothing as equal to "", so First is never called on a Nothing name.
+        If LKTeacherModel Is Nothing Then
+            Return "*"
+        End If
         If LKTeacherModel.FirstName <> "" AndAlso LKTeacherModel.LastName <> "" Then
             ' Takes the first letter of each name, upper-cased with the current culture: FirstName
             ' "x" and LastName "y" give "XY".
