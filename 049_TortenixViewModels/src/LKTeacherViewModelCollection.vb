@@ -59,7 +59,7 @@ Public Class LKTeacherViewModelCollection
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault().LookupChanged("")
+        vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
     Sub New()
         HelpPopupEnabled = True
