@@ -67,7 +67,7 @@ Public Class LKTortenixFormItemViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         ' This searches vmLK, the unfiltered list.
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
 #End Region
