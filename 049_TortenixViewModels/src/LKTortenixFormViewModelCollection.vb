@@ -82,7 +82,10 @@ Public Class LKTortenixFormViewModelCollection
 
 #Region "Overridden functions"
     Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        Dim ModifiedItem As LKTortenixFormViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        If ModifiedItem IsNot Nothing Then
+            ModifiedItem.LookupChanged("")
+        End If
     End Sub
 #End Region
 
