@@ -7,6 +7,7 @@ Imports Tortenix.Core.ViewModels
 Public Class LKTuitionApplicantViewModelCollection
     Inherits LKBaseViewModelCollection
     Private m_vmLK As Collections.ObjectModel.ObservableCollection(Of LKTuitionApplicantViewModel)
+    Private m_LoadingFilter As String
     Public Sub New()
     End Sub
     Public ReadOnly Property vmFilteredLK() As IEnumerable(Of LKTuitionApplicantViewModel)
@@ -15,12 +16,18 @@ Public Class LKTuitionApplicantViewModelCollection
                 If vmLK Is Nothing Then
                     If LoadLargeTableLKRecords() = False Then
                         ' e.g 3 characters.
-                        If LKFilter.Length >= 3 Then
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim vFilter As String = LKFilter
+                            m_LoadingFilter = vFilter
                             Task.Run(Async Function()
                                          ' Doubling each single quote keeps the typed text inside
                                          ' the quoted literal, e.g. O'Br becomes 'O''Br%'; the
                                          ' trailing % makes it a prefix match.
-                                         Await LoadLookupItemsAsync("PupilID like '" & LKFilter.Replace("'", "''") & "%'", False)
+                                         Try
+                                             Await LoadLookupItemsAsync("PupilID like '" & vFilter.Replace("'", "''") & "%'", False)
+                                         Finally
+                                             Threading.Interlocked.CompareExchange(m_LoadingFilter, Nothing, vFilter)
+                                         End Try
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
@@ -31,7 +38,7 @@ Public Class LKTuitionApplicantViewModelCollection
                     Return Nothing
                 End If
 
-                Dim vLK As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim vLK As IEnumerable(Of LKTuitionApplicantViewModel) = GetFilteredLKList()
                 If vLK Is Nothing Then
                     If EnsembleViewModel.IncludeArchive = True Then
                         Return vmLK.Take(EnsembleViewModel.LookupTakeNo)
@@ -77,7 +84,7 @@ Public Class LKTuitionApplicantViewModelCollection
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
     Public Overrides Sub FilterChanged()
         ' Clearing vmLK makes the next read of vmFilteredLK query the server with the new filter.
