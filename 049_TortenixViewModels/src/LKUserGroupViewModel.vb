@@ -15,6 +15,7 @@ Public Class LKUserGroupViewModelCollection
             ' Errors raised while a caller enumerates the result are not caught here.
             Try
                 Dim filteredList As IEnumerable(Of LKUserGroupViewModel) = DirectCast(GetFilteredLKList(), IEnumerable(Of LKUserGroupViewModel))
+                If filteredList IsNot Nothing Then filteredList = filteredList.Where(Function(x) x.UserGroupDsc.ToLower.StartsWith(LKFilter.ToLower))
 
                 If filteredList IsNot Nothing Then
                     If EnsembleViewModel.IncludeArchive = True Then
