@@ -129,7 +129,7 @@ Public Class LKUserRightViewModelCollection
 
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
     ' Only the first entry with this ID is refreshed.
-    vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+    vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault()?.LookupChanged("")
   End Sub
 #End Region
 End Class
