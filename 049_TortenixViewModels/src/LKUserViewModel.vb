@@ -85,7 +85,7 @@ Public Class LKUserViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         'Reload the individual item
         Dim LK = (From x In vmLK Where x.ID = ID).FirstOrDefault
-        LK.LookupChanged("")
+        If Not LK Is Nothing Then LK.LookupChanged("")
     End Sub
     ''' <summary>
     ''' Predicate and UseMaster are passed unchanged to the user lookup. The server reply is
@@ -569,12 +569,12 @@ Public Class LKUserViewModel
     End Property
     ''' <summary>
     ''' GetDisplayName is tried first, and EmailSignature is used only when it returns an empty
-    ''' string.
+    ''' or blank string.
     ''' </summary>
     Public Overrides ReadOnly Property DisplayName As String
         Get
             Dim RV As String = GetDisplayName()
-            If RV = "" Then
+            If Trim(RV) = "" Then
                 RV = EmailSignature
             End If
             Return RV
