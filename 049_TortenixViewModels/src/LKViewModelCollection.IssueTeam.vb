@@ -77,7 +77,8 @@ Public Class LKIssueTeamViewModelCollection
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        Dim item = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        If item IsNot Nothing Then item.LookupChanged("")
     End Sub
 
 #Region " Server Calls "
