@@ -65,7 +65,8 @@ Public Class LKIssueTeamMemberViewModelCollection
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        Dim vmItem As LKIssueTeamMemberViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        If vmItem IsNot Nothing Then vmItem.LookupChanged("")
     End Sub
 
 #Region " Server Calls "
