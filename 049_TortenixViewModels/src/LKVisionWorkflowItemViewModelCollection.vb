@@ -55,8 +55,9 @@ Public Class LKVisionWorkflowItemViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         ' Searches the full list, not the filtered one.
+        If Me.vmLK Is Nothing Then Return
         Dim LK As LKVisionWorkflowItemViewModel = (From item In Me.vmLK Where (item.ID = ID)).FirstOrDefault
-        LK.LookupChanged()
+        If LK IsNot Nothing Then LK.LookupChanged()
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
