@@ -25,9 +25,9 @@ Public Class LKVisionWorkflowViewModelCollection
                             ' case-insensitive prefix, so the filter "ins" matches
                             ' "Inspection". A Nothing filter or description throws here, and
                             ' the Catch turns that into Nothing.
-                            Return vmLK.Where(Function(x) x.VisionWorkflowDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                            Return vmLK.Where(Function(x) x.VisionWorkflowDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                         Else
-                            Return vmLK.Where(Function(x) x.VisionWorkflowDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
+                            Return vmLK.Where(Function(x) x.VisionWorkflowDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo).ToList()
                         End If
                     Else
                         If EnsembleViewModel.IncludeArchive Then
