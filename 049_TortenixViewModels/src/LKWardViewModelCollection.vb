@@ -27,9 +27,9 @@ Public Class LKWardViewModelCollection
                     If EnsembleViewModel.IncludeArchive Then
                         ' This is a case-insensitive prefix match on WardDsc. A Nothing LKFilter
                         ' or WardDsc throws here, so the property returns Nothing.
-                        Return vmLK.Where(Function(x) x.WardDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.WardDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     Else
-                        Return vmLK.Where(Function(x) x.WardDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.WardDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     End If
 
                 End If
