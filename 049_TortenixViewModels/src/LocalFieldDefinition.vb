@@ -31,7 +31,7 @@ Public Class LocalFieldDefinition
         If DataType Is GetType(String) Then
             Return CStr(DataValue)
         Else
-            Return DataValue.ToString
+            Return If(DataValue Is Nothing, "", DataValue.ToString)
         End If
     End Function
 
@@ -39,10 +39,11 @@ Public Class LocalFieldDefinition
         If DataType Is GetType(String) Then
             Dim parsedString As String = ""
             If Not DataValue Is Nothing Then
-                parsedString = CStr(DataValue)
+                parsedString = CStr(DataValue).Replace("""", """""")
                 Dim i As Integer = parsedString.IndexOf(Chr(13))
                 Do While Not i < 0
-                    parsedString = parsedString.Substring(0, i) & """ & vbCrLf & """ & parsedString.Substring(i + 2)
+                    Dim n As Integer = If(i + 1 < parsedString.Length AndAlso parsedString.Chars(i + 1) = Chr(10), 2, 1)
+                    parsedString = parsedString.Substring(0, i) & """ & " & If(n = 2, "vbCrLf", "vbCr") & " & """ & parsedString.Substring(i + n)
                     i = parsedString.IndexOf(Chr(13))
                 Loop
             End If
