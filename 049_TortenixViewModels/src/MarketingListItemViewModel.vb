@@ -578,9 +578,9 @@ Public Class MarketingListItemViewModel
 			If AvailList IsNot Nothing Then
 				Return AvailList.ToList()
 			Else
-				' Nothing means the lookups have not been loaded yet. An empty list means they
-				' loaded, or failed, with no entries.
-				If MarketingListLK Is Nothing Then Return Nothing
+				' Nothing means the lookups have not been loaded yet, or the item belongs to a
+				' parent collection. An empty list means they loaded, or failed, with no entries.
+				If ParentCollection IsNot Nothing OrElse MarketingListLK Is Nothing Then Return Nothing
 				' Archived marketing lists are left out of the choices. The full
 				' MarketingListLK still holds them, so a saved Guid can still match one.
 				Return MarketingListLK.Where(Function(x) x.Archive = False).ToList()
