@@ -202,7 +202,7 @@ Partial Public Class OnlinePaymentViewModel
             ' from before the toggle.
             Dim PreviousState As Boolean = CardScheduleLine.HasValue
             If value = True Then
-                Dim NewCardScheduleLine As Nullable(Of Guid)
+                Dim NewCardScheduleLine As Nullable(Of Guid) = CardScheduleLine
                 CardScheduleLine = NewCardScheduleLine
             Else
                 'Transition from True to False
@@ -318,7 +318,7 @@ Partial Public Class OnlinePaymentViewModel
             ' state.
             Dim PreviousState As Boolean = InvoiceTransID.HasValue
             If value = True Then
-                Dim NewInvoiceTransID As Nullable(Of Guid)
+                Dim NewInvoiceTransID As Nullable(Of Guid) = InvoiceTransID
                 InvoiceTransID = NewInvoiceTransID
             Else
                 'Transition from True to False
