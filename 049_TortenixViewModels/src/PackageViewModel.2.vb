@@ -179,7 +179,7 @@ Partial Public Class PackageViewModel : Inherits ListModifyItemBaseViewModel
     Public ReadOnly Property Debtor_DDAmount As Decimal
         Get
             If Bootstrapper.isDesignMode Then Return 1
-            Return Debtor_DebtorLK?.DDAmount
+            Return If(Debtor_DebtorLK?.DDAmount, 0D)
         End Get
     End Property
 
