@@ -549,9 +549,9 @@ Partial Public Class PackageViewModel
     <VSEditor("tblContact", "BlockAllCommunication")>
     Public ReadOnly Property PupilID_BlockAllCommunication As Boolean
         Get
-            ' The null-conditional read yields Nothing when no pupil lookup is loaded. Converting
-            ' that to Boolean gives False, so a missing pupil reads as not blocked.
-            Return If(Bootstrapper.isDesignMode, False, PupilID_PupilLK?.BlockAllCommunication)
+            ' The null-conditional read yields Nothing when no pupil lookup is loaded. That falls
+            ' back to False, so a missing pupil reads as not blocked.
+            Return If(Bootstrapper.isDesignMode, False, If(PupilID_PupilLK?.BlockAllCommunication, False))
         End Get
     End Property
     Public ReadOnly Property PupilID_BlockAllCommunication_Label As String
@@ -585,9 +585,9 @@ Partial Public Class PackageViewModel
     <VSEditor("tblPupil", "Archive")>
     Public ReadOnly Property PupilID_Archive As Boolean
         Get
-            ' As above, a missing pupil lookup converts to False, so the pupil reads as not
+            ' As above, a missing pupil lookup falls back to False, so the pupil reads as not
             ' archived.
-            Return If(Bootstrapper.isDesignMode, False, PupilID_PupilLK?.Archive)
+            Return If(Bootstrapper.isDesignMode, False, If(PupilID_PupilLK?.Archive, False))
         End Get
     End Property
     Public ReadOnly Property PupilID_Archive_Label As String
@@ -667,10 +667,10 @@ Partial Public Class PackageViewModel
     <VSEditor("tblAcademicYear", "AcademicYearNo")>
     Public ReadOnly Property AcademicYear_AcademicYearNo As Integer
         Get
-            ' With no year lookup the result converts to 0. The Read-mode check below compares
+            ' With no year lookup the result falls back to 0. The Read-mode check below compares
             ' with Nothing, which for an Integer is 0, so a year number of 0 is hidden just like a
             ' missing lookup.
-            Return If(Bootstrapper.isDesignMode, 1, AcademicYear_AcademicYearLK?.AcademicYearNo)
+            Return If(Bootstrapper.isDesignMode, 1, If(AcademicYear_AcademicYearLK?.AcademicYearNo, 0))
         End Get
     End Property
     Public ReadOnly Property AcademicYear_AcademicYearNo_Label As String
@@ -793,7 +793,7 @@ Partial Public Class PackageViewModel
     Public ReadOnly Property AcademicYear_DefaultMaxSessions As Integer
         Get
             ' With no year lookup the Integer result is 0.
-            Return If(Bootstrapper.isDesignMode, 1, AcademicYear_AcademicYearLK?.DefaultMaxSessions)
+            Return If(Bootstrapper.isDesignMode, 1, If(AcademicYear_AcademicYearLK?.DefaultMaxSessions, 0))
         End Get
     End Property
     Public ReadOnly Property AcademicYear_DefaultMaxSessions_Label As String
