@@ -60,8 +60,8 @@ Partial Public Class PackageViewModel
 #Region "InvoiceTransID"
 
     Public Async Function EnsureInvoiceTransID_DLInvoiceLKLoaded() As Task
-        ' When nothing is cached, InvoiceTransID must have a value, or .Value below throws.
-        If m_InvoiceTransID_DLInvoiceLK Is Nothing OrElse m_InvoiceTransID_DLInvoiceLK.ID <> InvoiceTransID Then
+        ' The lookup is skipped while InvoiceTransID has no value, since .Value below would throw.
+        If InvoiceTransID.HasValue AndAlso (m_InvoiceTransID_DLInvoiceLK Is Nothing OrElse m_InvoiceTransID_DLInvoiceLK.ID <> InvoiceTransID) Then
             Dim proxy = New DLInvoiceProxy()
             Dim serverReply = Await proxy.DLInvoiceLookupItemAsync(InvoiceTransID.Value, False)
             If Not serverReply.Success Then
