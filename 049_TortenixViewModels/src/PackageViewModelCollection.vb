@@ -107,7 +107,9 @@ Public Class PackageViewModelCollection
     Dim viewModel As PackageViewModel = (From List As PackageViewModel In vmList
                                       Where List.ID = ID).FirstOrDefault
 
-    viewModel.RaisePropertyChanged("")
+    If Not (viewModel Is Nothing) Then
+      viewModel.RaisePropertyChanged("")
+    End If
 
   End Sub
 
