@@ -1627,7 +1627,7 @@ Public Class ParameterPortalViewModel
 		' the list is simply empty.
 		If Not LookupsLoaded Then
 			LookupsLoaded = True
-			Dim proxy As New TortenixFormProxy
+			Using proxy As New TortenixFormProxy
 			' ConfigureAwait(False) means the rest of this method, including the property-change
 			' notifications, may run off the calling context.
 			Dim replyList As ServerLKModelListReplyContext(Of LKTortenixFormModel) = Await proxy.TortenixFormLookupAsync("", False).ConfigureAwait(False)
@@ -1643,6 +1643,7 @@ Public Class ParameterPortalViewModel
 				' the "no forms" message.
 				TortenixFormLK = New List(Of LKTortenixFormViewModel)
 			End If
+			End Using
 			RaisePropertyChanged(NameOf(AvailableTortenixFormLK))
 			' This name is raised as a literal string, so renaming a property will not be caught
 			' by the compiler.
