@@ -1229,6 +1229,7 @@ Partial Public Class PayScalePointViewModel
     End Get
     Set(ByVal value As List(Of LKPayScaleViewModel))
       If Me.ChangePropertyValue(Of List(Of LKPayScaleViewModel))(Me.m_PayScaleLK, value) Then
+        Me.RaisePropertyChanged("PayScaleLK")
         Me.RaisePropertyChanged("PayScale")
       End If
     End Set
