@@ -156,10 +156,10 @@ Public Class PayScalePointViewModelCollection
         Dim List As New List(Of syncPayScalePointModel)
         Dim DeletedIDs As New List(Of Guid)
 
-        ' An item whose lookup has ModifyProperties goes only to the sync update list, even if
-        ' it is also deleted. Other deleted items go to the sync deletion list.
+        ' An item whose lookup has ModifyProperties goes to the sync update list unless it is
+        ' deleted. Deleted items go to the sync deletion list.
         For Each PayScalePointViewModel In vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
-            If PayScalePointViewModel.LKPayScalePointViewModel IsNot Nothing AndAlso PayScalePointViewModel.LKPayScalePointViewModel.ModifyProperties Then
+            If PayScalePointViewModel.LKPayScalePointViewModel IsNot Nothing AndAlso PayScalePointViewModel.LKPayScalePointViewModel.ModifyProperties AndAlso Not PayScalePointViewModel.ItemModelBase.IsDeleted Then
                 Dim syncMessage As New syncPayScalePointModel
                 With syncMessage
                     .PayScalePoint = PayScalePointViewModel.PayScalePoint
