@@ -153,7 +153,7 @@ Public Class PostTransactionViewModel
             Return m_TransDate
         End Get
         Set(value As DateTime)
-            If ChangePropertyValue(m_TransDate, value) Then RaisePropertyChanged("AdjustmentDate")
+            If ChangePropertyValue(m_TransDate, value) Then RaisePropertyChanged("TransDate")
         End Set
     End Property
 
@@ -685,7 +685,7 @@ Public Class PostTransactionViewModel
             Return m_PostDebtor_SelectLedgerViewModel
         End Get
         Set(value As Debtor_SelectLedgerViewModel)
-            If ChangePropertyValue(m_PostDebtor_SelectLedgerViewModel, value) Then RaisePropertyChanged("PostTransactionViewModel")
+            If ChangePropertyValue(m_PostDebtor_SelectLedgerViewModel, value) Then RaisePropertyChanged("PostDebtor_SelectLedgerViewModel")
         End Set
     End Property
 
