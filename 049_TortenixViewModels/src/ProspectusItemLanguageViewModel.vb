@@ -707,6 +707,7 @@ Public Class ProspectusItemLanguageViewModel
             ' The cached entry is reused while its ID still equals the key, and the list is
             ' scanned again only after the key changes.
             If m_ProspectusItem_ProspectusItemLK Is Nothing OrElse m_ProspectusItem_ProspectusItemLK.ID <> ProspectusItem Then
+                m_ProspectusItem_ProspectusItemLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each item In ParentCollection.ProspectusItemLK
                         If item.ID = ProspectusItem Then
