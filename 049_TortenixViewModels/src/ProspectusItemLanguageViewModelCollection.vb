@@ -94,7 +94,7 @@ Public Class ProspectusItemLanguageViewModelCollection
 		' Matches on ID, so it relies on Add having copied the key into ID.
 		Dim item = vmList.Where(Function(List) List.ID = ID).FirstOrDefault
 		' An empty property name tells bindings that every property of the item changed.
-		item.RaisePropertyChanged("")
+		If item IsNot Nothing Then item.RaisePropertyChanged("")
 
 	End Sub
 
