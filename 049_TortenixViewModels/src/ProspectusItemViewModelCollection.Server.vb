@@ -149,9 +149,9 @@ Partial Public Class ProspectusItemViewModelCollection
         Dim syncDeletedProspectusItem As New List(Of Guid)
         For Each ProspectusItemViewModel As ProspectusItemViewModel In (From Item In vmList
                                                                         Where Not Item.ItemModelBase Is Nothing AndAlso Item.ItemModelBase.IsAddedOrModifiedOrDeleted)
-            ' Only items whose lookup entry asks for ModifyProperties are sent as upserts. A
-            ' deleted item is sent for deletion only when this check is false.
-            If Not ProspectusItemViewModel.LKProspectusItemViewModel Is Nothing AndAlso ProspectusItemViewModel.LKProspectusItemViewModel.ModifyProperties Then
+            ' Only items that are not deleted and whose lookup entry asks for ModifyProperties are
+            ' sent as upserts. A deleted item is always sent for deletion.
+            If Not ProspectusItemViewModel.ItemModelBase.IsDeleted AndAlso Not ProspectusItemViewModel.LKProspectusItemViewModel Is Nothing AndAlso ProspectusItemViewModel.LKProspectusItemViewModel.ModifyProperties Then
                 Dim syncProspectusItemModel As New syncProspectusItemModel
                 With syncProspectusItemModel
                     .ProspectusItem = ProspectusItemViewModel.ProspectusItem
