@@ -305,7 +305,10 @@ Partial Public Class ProspectusVenueViewModel
             Return m_ProspectusLK
         End Get
         Set(value As List(Of LKProspectusViewModel))
-            If ChangePropertyValue(m_ProspectusLK, value, "") Then RaisePropertyChanged(NameOf(Prospectus))
+            If ChangePropertyValue(m_ProspectusLK, value, "") Then
+                RaisePropertyChanged(NameOf(ProspectusLK))
+                RaisePropertyChanged(NameOf(Prospectus))
+            End If
         End Set
     End Property
 
