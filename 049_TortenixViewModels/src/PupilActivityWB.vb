@@ -369,6 +369,7 @@ Public Class PupilActivityWB
                     ' Example: terms of 10, 12 and 11 weeks give sessions 1 to 33, while LoopNo
                     ' restarts at 1 for each term.
                     SessionNo += 1
+                    DiaryDate = GetNextDateTime(DiaryDate, ActivityPlanYearViewModel.Frequency)
                 Else
                     Exit For
                 End If
@@ -383,17 +384,17 @@ Public Class PupilActivityWB
         Dim Rtn As Date = OrgDateTime
         Select Case Frequency
             Case "D"
-                Rtn.AddDays(1)
+                Rtn = Rtn.AddDays(1)
             Case "W"
-                Rtn.AddDays(7)
+                Rtn = Rtn.AddDays(7)
             Case "B"
-                Rtn.AddDays(7)
+                Rtn = Rtn.AddDays(7)
             Case "M"
-                Rtn.AddMonths(1)
+                Rtn = Rtn.AddMonths(1)
             Case "T"
-                Rtn.AddDays(1)
+                Rtn = Rtn.AddDays(1)
             Case Else
-                Rtn.AddDays(7)
+                Rtn = Rtn.AddDays(7)
         End Select
 
         Return Rtn
@@ -675,13 +676,14 @@ Public Class PupilActivityWB
                 If Venue IsNot Nothing Then
                     CentreID = Venue.CentreID
                 Else
-                    Dim CDataProxy As New CentreProxy
-                    Dim CReply = Await CDataProxy.CentreLookupAsync($"ContactName='{QuoteFilterValue(CentreName)}'", False)
-                    If Not CReply.Success Then
-                        ErrorAction("Cross Ref failed " & CReply.ErrorContext.Message)
-                        Return False
-                    End If
-                    If CReply.ModelList.Count > 0 Then CentreID = CReply.ModelList(0).CentreID
+                    Using CDataProxy As New CentreProxy
+                        Dim CReply = Await CDataProxy.CentreLookupAsync($"ContactName='{QuoteFilterValue(CentreName)}'", False)
+                        If Not CReply.Success Then
+                            ErrorAction("Cross Ref failed " & CReply.ErrorContext.Message)
+                            Return False
+                        End If
+                        If CReply.ModelList.Count > 0 Then CentreID = CReply.ModelList(0).CentreID
+                    End Using
                 End If
 
                 If CentreID = Nothing Then
@@ -1484,8 +1486,10 @@ Public Class PupilActivityWB
                     If ActPlan.TeacherID <> Guid.Empty Then TeacherList.Add(ActPlan.TeacherID, New List(Of UnAvailable))
 
                     ' Imported schedules have no room and an empty venue unavailability list. A
-                    ' teacher is included only when the row named one.
-                    Dim DiaryReply As ServerReplyContext = CreateSchedule(NewActivityPlanVM, NewActivityPlanYearVM, Parent.AcademicYearViewModel, ActPlan.ContactCategory, ActPlan.DayNo, ActPlan.StartTime, ActPlan.Duration, Nothing, ActPlan.VenueName, "", SessionList, TeacherList, VenueList)
+                    ' teacher is included only when the row named one. Validate numbers days from
+                    ' 1 (Sunday) with 0 for no day, while CreateSchedule takes 0 (Sunday) to 6 and
+                    ' -1 for no day, so one is taken off here.
+                    Dim DiaryReply As ServerReplyContext = CreateSchedule(NewActivityPlanVM, NewActivityPlanYearVM, Parent.AcademicYearViewModel, ActPlan.ContactCategory, ActPlan.DayNo - 1, ActPlan.StartTime, ActPlan.Duration, Nothing, ActPlan.VenueName, "", SessionList, TeacherList, VenueList)
                     If Not DiaryReply.Success Then
                         ErrorAction("Commit failed on Diary Create " & DiaryReply.ErrorContext.Message)
                         Return False
@@ -1644,7 +1648,7 @@ Public Class PupilActivityWB
         Dim ActivityPlanViewModel As ActivityPlanViewModel = Parent.ActivityPlanViewModelCollection.vmList.Where(Function(x) x.ActivityPlan = ActivityPlan).FirstOrDefault
         If ActivityPlanViewModel Is Nothing Then
             ActivityPlanViewModel = New ActivityPlanViewModel(Parent.ActivityPlanViewModelCollection, True, Nothing, Nothing)
-            Dim ActPlanReply As ServerReplyContext = Await ActivityPlanViewModel.GetItem(1)
+            Dim ActPlanReply As ServerReplyContext = Await ActivityPlanViewModel.GetItem(ActivityPlan, 1)
             If Not ActPlanReply.Success Then
                 ErrorAction("Commit failed reading activity plan " & ActPlanReply.ErrorContext.Message)
                 Return False
