@@ -305,7 +305,7 @@ Partial Public Class PupilExamViewModel
         Get
             ' Nothing converted to Boolean is False, so the designer shows this flag as unset.
             If isDesignMode Then Return Nothing
-            Return Me.PupilID_PupilLK?.[Contact1ShareInfoAllowed]
+            Return If(Me.PupilID_PupilLK?.[Contact1ShareInfoAllowed], False)
         End Get
     End Property
 
@@ -341,7 +341,7 @@ Partial Public Class PupilExamViewModel
         Get
             ' Nothing converted to Boolean is False, so the designer shows this flag as unset.
             If isDesignMode Then Return Nothing
-            Return Me.PupilID_PupilLK?.[Contact2ShareInfoAllowed]
+            Return If(Me.PupilID_PupilLK?.[Contact2ShareInfoAllowed], False)
         End Get
     End Property
 
