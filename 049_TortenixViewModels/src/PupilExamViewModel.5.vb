@@ -323,7 +323,7 @@ Partial Public Class PupilExamViewModel
 
             Else
 
-                Return PupilID_PupilLK?.BlockAllCommunication
+                Return (PupilID_PupilLK?.BlockAllCommunication).GetValueOrDefault()
 
             End If
 
@@ -471,6 +471,8 @@ Partial Public Class PupilExamViewModel
 
             ' Get the Entity from the internal List of Items...
             If m_ExamBoard_ExamBoardLK Is Nothing OrElse m_ExamBoard_ExamBoardLK.ID <> ExamBoard Then
+
+                m_ExamBoard_ExamBoardLK = Nothing
 
                 ' A lookup list held by the parent collection takes priority over this item's
                 ' own ExamBoardLK. A standalone record, which has no parent collection, uses
@@ -636,7 +638,7 @@ Partial Public Class PupilExamViewModel
 
             Else
 
-                Return ExamBoard_ExamBoardLK?.Archive
+                Return (ExamBoard_ExamBoardLK?.Archive).GetValueOrDefault()
 
             End If
 
@@ -1137,7 +1139,7 @@ Partial Public Class PupilExamViewModel
 
             Else
 
-                Return TeacherID_TeacherLK?.ContractBasis
+                Return (TeacherID_TeacherLK?.ContractBasis).GetValueOrDefault()
 
             End If
 
@@ -1242,7 +1244,7 @@ Partial Public Class PupilExamViewModel
 
             Else
 
-                Return TeacherID_TeacherLK?.QualifiedTeacher
+                Return (TeacherID_TeacherLK?.QualifiedTeacher).GetValueOrDefault()
 
             End If
 
