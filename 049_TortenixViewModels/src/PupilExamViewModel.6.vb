@@ -334,7 +334,7 @@ Partial Public Class PupilExamViewModel
             ' Design mode shows the flag as unset.
             If Bootstrapper.isDesignMode = True Then Return False
 
-            Return TeacherID_TeacherLK?.VisionModerator
+            Return If(TeacherID_TeacherLK?.VisionModerator, False)
         End Get
     End Property
 
@@ -371,7 +371,7 @@ Partial Public Class PupilExamViewModel
         Get
             If Bootstrapper.isDesignMode = True Then Return False
 
-            Return TeacherID_TeacherLK?.VisionAdministrator
+            Return If(TeacherID_TeacherLK?.VisionAdministrator, False)
         End Get
     End Property
 
