@@ -639,9 +639,9 @@ Partial Public Class PupilExamViewModel
     Get
       Dim Val = ""
       If Not UserGetFormattedValue("TimeOfExam", Val) Then
-        ' This uses the same day-month-year pattern as the exam date, so the time of day never
-        ' appears in this text.
-        If TimeOfExam.HasValue Then Val = String.Format(Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", TimeOfExam)
+        ' This uses the short time pattern of the UI culture, so the time of day appears in
+        ' this text.
+        If TimeOfExam.HasValue Then Val = String.Format(Thread.CurrentThread.CurrentUICulture, "{0:t}", TimeOfExam)
       End If
       Return Val
     End Get
