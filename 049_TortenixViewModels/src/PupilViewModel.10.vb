@@ -648,6 +648,7 @@ Partial Public Class PupilViewModel
                 ' This is a linear scan over the whole list. It runs again on any read after the
                 ' ID has changed, and every Contact1RelationshipType_* property reads through this
                 ' getter.
+                m_Contact1RelationshipType_RelationshipTypeLK = Nothing
                 For Each lk As LKRelationshipTypeViewModel In RelationshipTypeLK
                     If lk.ID = Contact1RelationshipType Then
                         m_Contact1RelationshipType_RelationshipTypeLK = lk
