@@ -619,7 +619,7 @@ Partial Public Class PupilViewModel
   End Property
   Public ReadOnly Property Relationship_Label As String
     Get
-      Return Language.GetLanguageString("Relationship_Label", "Name")
+      Return Language.GetLanguageString("Relationship_Label", "Relationship")
     End Get
   End Property
 
