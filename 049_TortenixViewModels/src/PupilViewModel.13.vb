@@ -175,11 +175,13 @@ Partial Public Class PupilViewModel
     ' Check if we should override the props (for some reason...)
     Me.BeforeGetItem()
 
-    ' Get the proxy
-    Dim rp = New PupilProxy
-
     ' Create a reply object
-    Dim val As ServerModelReplyContext(Of PupilModel) = Await rp.GetPupilAsync(Me.ID, Me.IncludeContact, False)
+    Dim val As ServerModelReplyContext(Of PupilModel)
+
+    ' Get the proxy
+    Using rp = New PupilProxy
+      val = Await rp.GetPupilAsync(Me.ID, Me.IncludeContact, False)
+    End Using
 
     ' Check the result
     If val.Success Then
