@@ -56,7 +56,7 @@ Partial Public Class PupilViewModel
             If _ServerReplyContext.Success Then
 
                 '############ Update Pupil
-                Dim _PupilProxy As New PupilProxy()
+                Using _PupilProxy As New PupilProxy()
 
                 ' With no pending change, no update is sent and the BeforeUpdateUserCode reply is
                 ' returned.
@@ -99,6 +99,7 @@ Partial Public Class PupilViewModel
                     End If
 
                 End If
+                End Using
 
             End If
 
@@ -180,7 +181,7 @@ Partial Public Class PupilViewModel
                         If LKPupilViewModelCollection.vmLK IsNot Nothing Then
                             LKPupilViewModelCollection.vmLK.Add(New LKPupilViewModel With {.LKPupilModel = _LKPupilModel})
                         End If
-                    Else
+                    ElseIf LKPupilViewModelCollection.vmLK IsNot Nothing Then
                         ' A modified pupil missing from the open list is left out. Only the first
                         ' row with a matching PupilID is refreshed.
                         Dim _LKPupilViewModel As LKPupilViewModel = LKPupilViewModelCollection.vmLK.Where(Function(Item) Item.ID = Me.PupilID).FirstOrDefault
@@ -196,7 +197,7 @@ Partial Public Class PupilViewModel
             Dim _LKPupilViewModel As LKPupilViewModel = Nothing
             Dim _LKPupilModel As LKPupilModel
 
-            If Not LKPupilViewModelCollection Is Nothing Then
+            If Not LKPupilViewModelCollection Is Nothing AndAlso LKPupilViewModelCollection.vmLK IsNot Nothing Then
                 _LKPupilViewModel = LKPupilViewModelCollection.vmLK.Where(Function(Item) Item.ID = Me.PupilID).FirstOrDefault
                 If _LKPupilViewModel IsNot Nothing Then
                     _LKPupilModel = _LKPupilViewModel.LKPupilModel
