@@ -39,6 +39,7 @@ Partial Public Class PupilViewModel
             Return Nothing
         End If
         ' Only the first matching row is used.
+        If sTypeContext.ModelList.Count = 0 Then Return Nothing
         Return sTypeContext.ModelList(0)
     End Function
 #End Region
