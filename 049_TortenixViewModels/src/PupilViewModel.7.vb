@@ -22,6 +22,7 @@ Partial Public Class PupilViewModel
                     ' search of DisabilityLK runs only before the first match or after
                     ' Disability8 changes.
                     If m_Disability8_DisabilityLK Is Nothing OrElse m_Disability8_DisabilityLK.ID <> Disability8 Then
+                        m_Disability8_DisabilityLK = Nothing
                         For Each Item As LKDisabilityViewModel In DisabilityLK
                             If Item.ID = Disability8 Then
                                 m_Disability8_DisabilityLK = Item
