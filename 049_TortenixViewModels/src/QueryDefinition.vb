@@ -22,7 +22,7 @@ Imports System.Xml
 
             Dim node As XmlAttribute
             'use the first node to setup the QueryDefinition Properties
-            For Each node In xmlDoc.ChildNodes(1).Attributes
+            For Each node In xmlDoc.DocumentElement.Attributes
                 Select Case node.Name.ToUpper
                     Case "TITLE"
                         Me.Title = node.Value
@@ -40,7 +40,7 @@ Imports System.Xml
             Next
 
             Dim cNode As XmlNode
-            For Each cNode In xmlDoc.ChildNodes(1).ChildNodes
+            For Each cNode In xmlDoc.DocumentElement.ChildNodes
                 Select Case cNode.Name.ToUpper
                     Case "QUERY"
                         'setup the properties of the SQLcmdText
@@ -58,7 +58,7 @@ Imports System.Xml
                             ' Only CDATA children count; SQL written as plain text inside QUERY is
                             ' not picked up.
                             If textNode.NodeType = XmlNodeType.CDATA Then
-                                Me.SQLcmdText += cNode.InnerText
+                                Me.SQLcmdText += textNode.Value
                             End If
                         Next
                     Case "PARAMETERS"
@@ -108,7 +108,7 @@ Imports System.Xml
                                                     Case "DATE"
                                                         Param.DataType = GetType(Date)
                                                     Case "GUID"
-                                                        Param.DataType = GetType(Int32)
+                                                        Param.DataType = GetType(Guid)
                                                 End Select
                                             Case "OPTIONAL"
                                                 ' Any value other than YES, in any case, makes the
@@ -132,7 +132,7 @@ Imports System.Xml
 
                                                 For Each sqlNode As XmlNode In queryNode.ChildNodes
                                                     If sqlNode.NodeType = XmlNodeType.CDATA Then
-                                                        Param.SQL += queryNode.InnerText
+                                                        Param.SQL += sqlNode.Value
                                                     End If
                                                 Next
                                         End Select
