@@ -514,6 +514,7 @@ Public Class QueryPredicateViewModel
         End Get
         Set(value As List(Of LKQueryViewModel))
             If ChangePropertyValue(Of List(Of LKQueryViewModel))(m_QueryLK, value) Then
+                RaisePropertyChanged("QueryLK")
                 RaisePropertyChanged("Query")
             End If
         End Set
@@ -555,6 +556,7 @@ Public Class QueryPredicateViewModel
                 'Setting the LookUp record for the current QueryID involves a simple
                 'search through the Query records for the correct ID value
                 '--------------------------------------------------------
+                m_QueryID_QueryLK = Nothing
                 For Each lk As LKQueryViewModel In QueryLK
                     If lk.ID = QueryID Then
                         m_QueryID_QueryLK = lk
