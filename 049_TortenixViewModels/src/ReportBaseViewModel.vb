@@ -133,6 +133,8 @@ Public MustInherit Class ReportBaseViewModel
     End Property
     Private m_DisplayReportCommand As Object
 
+    Private m_PreviewRunning As Boolean
+
     Private Function DisplayReportCommandCanExecute() As Boolean
         Return True
     End Function
@@ -248,21 +250,27 @@ Public MustInherit Class ReportBaseViewModel
 
     Private Async Sub DisplayReportCommandExecute(Param As Object)
         ' executing 
-        If Await PreviewReport() Then
-            ' Any pending hint is cancelled before the panel collapses. The timer is restarted
-            ' only for the first hint.
-            HelpTimer.Stop()
-            DialogTitleAngle = 270
-            DialogDetailVisible = False
-            DialogWidth = "Auto"
-            If VertMsgDisplayed = False Then
-                ' The container for help popups is captured only on the first successful preview.
-                ' Later previews keep the first Param.
-                ReportContainer = Param
-                HelpTimer.Start()
-                VertMsgDisplayed = True
+        If m_PreviewRunning Then Return
+        m_PreviewRunning = True
+        Try
+            If Await PreviewReport() Then
+                ' Any pending hint is cancelled before the panel collapses. The timer is restarted
+                ' only for the first hint.
+                HelpTimer.Stop()
+                DialogTitleAngle = 270
+                DialogDetailVisible = False
+                DialogWidth = "Auto"
+                If VertMsgDisplayed = False Then
+                    ' The container for help popups is captured only on the first successful preview.
+                    ' Later previews keep the first Param.
+                    ReportContainer = Param
+                    HelpTimer.Start()
+                    VertMsgDisplayed = True
+                End If
             End If
-        End If
+        Finally
+            m_PreviewRunning = False
+        End Try
     End Sub
 
     Public Async Function PreviewReport() As Task(Of Boolean)
