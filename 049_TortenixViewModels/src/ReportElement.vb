@@ -142,7 +142,7 @@ Public MustInherit Class ReportElement
                         ' "Price_2" gives the base "Price" and a first try of 3, which is raised
                         ' past any higher "Price_n". The loop checks again until the name is free.
                         Dim i As Integer = 0
-                        Do While ObjectNameExists(value)
+                        Do While ObjectNameExists(value) AndAlso value.ToLower <> m_Name.ToLower
                             Dim NewValue As String = value
                             ' LastIndexOf returns -1 when the name has no underscore, and then the
                             ' whole name is kept as the base.
