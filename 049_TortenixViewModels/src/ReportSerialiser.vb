@@ -94,7 +94,12 @@ Public Class ReportSerialiser
 
 			local_writer.WriteStartElement("Report")
 		End If
-		SerializeReport(local_writer, InsightReportDesign)
+		Try
+			SerializeReport(local_writer, InsightReportDesign)
+		Catch
+			local_writer.Close()
+			Throw
+		End Try
 
 
 		local_writer.WriteEndElement()
@@ -941,10 +946,12 @@ Public Class ReportSerialiser
 			w.IgnoreWhitespace = True
 			w.IgnoreComments = True
 
+			Dim fs As FileStream = Nothing
+			Dim r As XmlReader = Nothing
 			Try
-				Dim fs As FileStream = New FileStream(Filename, FileMode.Open, FileAccess.Read)
+				fs = New FileStream(Filename, FileMode.Open, FileAccess.Read)
 
-				Dim r As XmlReader = XmlReader.Create(fs, w)
+				r = XmlReader.Create(fs, w)
 
 				r.MoveToContent()
 				' Only a file whose root is a template is accepted. Any failure is shown and
@@ -965,12 +972,14 @@ Public Class ReportSerialiser
 				Return InsightReportTemplate
 
 			Catch ex As System.Exception
-				BaseViewModel.DisplayErrorMessage("The associated template definition " & Filename & " could not be read " & ex.Message, "Open Template")
+				If r IsNot Nothing Then r.Close()
+				If fs IsNot Nothing Then fs.Close()
+				BaseViewModel.DisplayErrorMessage("Open Template", "The associated template definition " & Filename & " could not be read " & ex.Message)
 				Return Nothing
 			End Try
 
 		Else
-			BaseViewModel.DisplayErrorMessage("The associated template definition " & Filename & " does no exist", "Open Template")
+			BaseViewModel.DisplayErrorMessage("Open Template", "The associated template definition " & Filename & " does no exist")
 			Return Nothing
 		End If
 
@@ -1174,7 +1183,6 @@ Public Class ReportSerialiser
 							If TypeOf CurrentElement Is Band Then
 								Detail.Name = DirectCast(CurrentElement, Band).Name & "_Detail"
 							End If
-							ReadXMLLevel(Reader.Depth, Reader, Detail, InsightReportDesign)
 
 						Case "subarea"
 							Dim SubArea As New SubArea(DirectCast(CurrentElement, AreaBase))
@@ -1184,11 +1192,13 @@ Public Class ReportSerialiser
 
 						Case "displayobject"
 							If TypeOf CurrentElement Is AreaBase Then
-								Dim SubArea As New SubArea(DirectCast(CurrentElement, AreaBase))
-								SubArea.Name = "SubArea_" & NextSubAreaID
+								If DirectCast(CurrentElement, AreaBase).SubAreas.Count = 0 Then
+									Dim SubArea As New SubArea(DirectCast(CurrentElement, AreaBase))
+									SubArea.Name = "SubArea_" & NextSubAreaID
 
-								NextSubAreaID += 1
-								DirectCast(CurrentElement, AreaBase).SubAreas.Add(SubArea)
+									NextSubAreaID += 1
+									DirectCast(CurrentElement, AreaBase).SubAreas.Add(SubArea)
+								End If
 
 								ReadDisplayObjectAttributes(Reader, DirectCast(CurrentElement, AreaBase).SubAreas(0), InsightReportDesign)
 							Else
@@ -1205,6 +1215,7 @@ Public Class ReportSerialiser
 					' An error in one element is shown and reading goes on with the next node,
 					' so a partly broken file still loads as far as possible.
 					Bootstrapper.PlatformHelper.DisplayErrorMessage("Read Definition", ex.Message)
+					LevelComplete = True
 				End Try
 			End While
 
@@ -1355,6 +1366,7 @@ Public Class ReportSerialiser
 		Dim Background As String = "Transparent"
 		Dim Foreground As String = "Black"
 		Dim LocalFieldName As String = ""
+		Dim VisibleValue As String = ""
 
 		Dim DisplayObject As DisplayObject
 
@@ -1392,6 +1404,8 @@ Public Class ReportSerialiser
 					Opacity = CType(Reader.Value, Double)
 				Case "localfieldname"
 					LocalFieldName = Reader.Value
+				Case "visible"
+					VisibleValue = Reader.Value
 				Case "displayobjecttype"
 					' Relies on Name having been read already; SerialiseDisplayObjects writes
 					' Name before DisplayObjectType.
@@ -1513,6 +1527,13 @@ Public Class ReportSerialiser
 				SubInsightReportDesign.Name = Name
 				DisplayObject = New SubReport(SubArea, SubInsightReportDesign)
 				DisplayObject.Name = Name
+				If VisibleValue <> "" Then
+					If VisibleValue.ToLower = "formula" Then
+						DisplayObject.Visible = New BooleanFormula(DisplayObject, "Visible", True)
+					Else
+						DisplayObject.Visible = New BooleanFormula(DisplayObject, "Visible", CType(VisibleValue, Boolean))
+					End If
+				End If
 				SubArea.DisplayObjects.Add(DisplayObject)
 				ReadSubReportAttributes(SubInsightReportDesign, Reader)
 				ReadXMLLevel(Reader.Depth, Reader, SubInsightReportDesign, SubInsightReportDesign)
@@ -2166,7 +2187,7 @@ Public Class ReportSerialiser
 
 		' An empty ReportElementType tries every lookup in turn: local field, formula field,
 		' area, sub-area, display object. The first match wins.
-		If Not Found AndAlso (TypeName = "" Or TypeName = "Tortenix.Insight.AreaBase" Or TypeName = "Tortenix.Insight.Detail" Or TypeName = "Tortenix.Insight.Footer" Or TypeName = "Tortenix.Insight.Header") Then
+		If Not Found AndAlso (TypeName = "" Or TypeName = "Tortenix.Insight.AreaBase" Or TypeName = "Tortenix.Insight.Detail" Or TypeName = "Tortenix.Insight.Footer" Or TypeName = "Tortenix.Insight.Header" Or TypeName = GetType(AreaBase).ToString Or TypeName = GetType(Detail).ToString Or TypeName = GetType(Footer).ToString Or TypeName = GetType(Header).ToString) Then
 			Dim AreaBase = InsightFunctions.FindArea(InsightReportDesign, ElementName)
 			If AreaBase IsNot Nothing Then
 				Dim my_info As PropertyInfo() = GetType(AreaBase).GetProperties()
@@ -2190,7 +2211,7 @@ Public Class ReportSerialiser
 			End If
 		End If
 
-		If Not Found AndAlso (TypeName = "" Or TypeName = "Tortenix.Insight.SubArea") Then
+		If Not Found AndAlso (TypeName = "" Or TypeName = "Tortenix.Insight.SubArea" Or TypeName = GetType(SubArea).ToString) Then
 			Dim SubArea = InsightFunctions.FindSubArea(InsightReportDesign, ElementName)
 			If SubArea IsNot Nothing Then
 				Dim my_info As PropertyInfo() = GetType(SubArea).GetProperties()
