@@ -93,7 +93,7 @@ Public Class ResourceTypeViewModelCollection : Inherits ListBaseViewModelCollect
         Dim ModifiedViewmodel As ResourceTypeViewModel = (From List In vmList Where List.ID = ID).FirstOrDefault
         ' An empty property name tells INotifyPropertyChanged listeners that every property
         ' changed.
-        ModifiedViewmodel.RaisePropertyChanged("")
+        If ModifiedViewmodel IsNot Nothing Then ModifiedViewmodel.RaisePropertyChanged("")
     End Sub
 
     Public Sub IncrementUpdateStages()
