@@ -117,6 +117,7 @@ Partial Public Class ResourceViewModel
                 ' ResourceGroup, so repeated binding reads stay cheap. With duplicate IDs, the
                 ' first match in list order wins.
                 If m_ResourceGroup_ResourceGroupLK Is Nothing OrElse m_ResourceGroup_ResourceGroupLK.ID <> ResourceGroup Then
+                    m_ResourceGroup_ResourceGroupLK = Nothing
                     For Each item As LKResourceGroupViewModel In ResourceGroupLK
                         If item.ID = ResourceGroup Then
                             m_ResourceGroup_ResourceGroupLK = item
