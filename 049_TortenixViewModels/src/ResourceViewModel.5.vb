@@ -161,8 +161,12 @@ Partial Public Class ResourceViewModel
     MyBase.PropertyModified(PropertyName, OldValue, SetModified)
     Select Case PropertyName
       Case "ResourceGroup"
-        ' A new group can mean a new category, and the category decides the description label.
+        ' A new group can mean a new category, and the category decides the description label
+        ' and which category-based fields are visible.
         RaisePropertyChanged("ResourceDsc_Label")
+        For Each visibleName As String In {"Variation", "Accessories", "Make", "Model", "Supplier", "SuppliersInvoiceNo", "OrderNo", "OriginalValue", "CurrentValue", "InsuranceValue", "InsuranceRef", "DateLastTested", "Quantity", "QuantityAvailable"}
+          RaisePropertyChanged(visibleName & "_Visible")
+        Next
       Case "DisposedOfReason"
         ' DisposedOfDate visibility depends on DisposedOfReason, so the bound view has to
         ' re-query it.
