@@ -858,7 +858,7 @@ SkipRemission:
                             End If
                             If ContextPackage.ModelList.Count > 0 Then
                                 Me.Package = ContextPackage.ModelList(0).Package
-                                Me.InvoiceTransID = ContextPackage.ModelList(0).InvoiceTransID
+                                Me.InvoiceTransID = ContextPackage.ModelList(0).InvoiceTransID.GetValueOrDefault
                             End If
                         End If
                         If Me.Package = Guid.Empty Then
@@ -883,7 +883,9 @@ SkipRemission:
                         If Me.InvoiceTransID = Guid.Empty Then
                             Me.InvoiceTransID = Guid.NewGuid()
                             'setup link to parent to get the header record
-                            Package.InvoiceTransID = Me.InvoiceTransID
+                            If Package IsNot Nothing Then
+                                Package.InvoiceTransID = Me.InvoiceTransID
+                            End If
                             'And we need to create the invoice
                             InvoiceIL = New ImportInvoice
                             InvoiceIL.TransID = Me.InvoiceTransID
@@ -1287,7 +1289,9 @@ SkipRemission:
                 End If
                 ' Nothing for VenueRoom arrives as Guid.Empty, so no room is set on the diary
                 ' entries.
-                Dim context As ServerReplyContext = CreateSchedule(ActivityPlanViewModel, ActivityPlanYearViewModel, Parent.AcademicYearViewModel, ActivityPlanIL.ContactCategory, ActivityPlanIL.DayNo, ActivityPlanIL.StartTime, ActivityPlanIL.Duration, Nothing, ActivityPlanIL.VenueName, "", SessionList, TeacherList, VenueUnavailableList)
+                ' Validate numbers days from 1 (Sunday) with 0 for no day, while CreateSchedule takes
+                ' 0 (Sunday) to 6 and -1 for no day, so one is taken off here.
+                Dim context As ServerReplyContext = CreateSchedule(ActivityPlanViewModel, ActivityPlanYearViewModel, Parent.AcademicYearViewModel, ActivityPlanIL.ContactCategory, ActivityPlanIL.DayNo - 1, ActivityPlanIL.StartTime, ActivityPlanIL.Duration, Nothing, ActivityPlanIL.VenueName, "", SessionList, TeacherList, VenueUnavailableList)
                 If Not context.Success Then
                     ErrorAction("Commit failed on Diary Create " & context.ErrorContext.Message)
                     Return False
@@ -1436,7 +1440,7 @@ SkipSchedule:
         Dim vmActivityPlan As ActivityPlanViewModel = Parent.ActivityPlanViewModelCollection.vmList.Where(Function(x) x.ActivityPlan = Me.ActivityPlan).FirstOrDefault
         If vmActivityPlan Is Nothing Then
             vmActivityPlan = New ActivityPlanViewModel(Parent.ActivityPlanViewModelCollection, True, Nothing, Nothing)
-            Dim ContextActivityPlan As ServerReplyContext = Await vmActivityPlan.GetItem(1)
+            Dim ContextActivityPlan As ServerReplyContext = Await vmActivityPlan.GetItem(Me.ActivityPlan, 1)
             If Not ContextActivityPlan.Success Then
                 ErrorAction("Commit failed reading activity plan " & ContextActivityPlan.ErrorContext.Message)
                 Return False
@@ -1451,7 +1455,10 @@ SkipSchedule:
                 ErrorAction("Commit failed reading diary " & DiaryContext.ErrorContext.Message)
                 Return False
             End If
+            Dim SessionsDone As New HashSet(Of Integer)
             For Each Diary In DiaryContext.ModelList
+                ' Venue, teacher and pupil entries share a SessionNo, so each session is taken once.
+                If Not SessionsDone.Add(Diary.SessionNo) Then Continue For
                 Dim DiaryStart As Date = Diary.StartDateTime.Value.Date
                 ' Only sessions on a day strictly after FromDate get a pupil entry. With FromDate
                 ' at midnight, a session on that same day is left out. A Nothing FromDate makes
