@@ -346,7 +346,7 @@ Partial Public Class SchoolViewModel
             Dim strValue As String = GetDisplayName()
             If strValue = "" Then
                 If LKViewModel Is Nothing Then
-                    strValue = IIf(Me.ContactViewModel.ContactName Is Nothing, "", Me.ContactViewModel.ContactName)
+                    strValue = If(Me.ContactViewModel Is Nothing OrElse Me.ContactViewModel.ContactName Is Nothing, "", Me.ContactViewModel.ContactName)
                     ' The placeholder text is used only for a record that is being added and
                     ' has no contact name yet.
                     If strValue = "" AndAlso Me.ItemModel IsNot Nothing AndAlso DirectCast(Me.ItemModel, BaseModel).IsAdded Then strValue = "Adding New Record"
