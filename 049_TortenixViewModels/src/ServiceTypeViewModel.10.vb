@@ -117,6 +117,8 @@ Partial Public Class ServiceTypeViewModel
                 'Lazy load a single object until the entity changes
                 If Me.m_AssistantManager_UserLK Is Nothing OrElse Me.m_AssistantManager_UserLK.ID <> Me.AssistantManager Then
 
+                    Me.m_AssistantManager_UserLK = Nothing
+
                     'Populate the lazy loaded object from the foreign key object list
                     For Each refObject As LKUserViewModel In Me.UserLK
                         If refObject.ID = Me.AssistantManager Then
@@ -130,7 +132,7 @@ Partial Public Class ServiceTypeViewModel
 
                 End If
 
-                ' If no entry matches, the cache is left as it was.
+                ' If no entry matches, the cache is left empty and Nothing is returned.
                 Return Me.m_AssistantManager_UserLK
 
             Else
