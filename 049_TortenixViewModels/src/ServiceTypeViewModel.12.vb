@@ -166,8 +166,10 @@ Partial Public Class ServiceTypeViewModel
             Dim oLKSCRVM As LKServiceTypeViewModel = Nothing
             If Not IsNothing(LKServiceTypeViewModelCollection) Then
                 oLKSCRVM = LKServiceTypeViewModelCollection.vmLK.Where(Function(x) x.ID = Me.ItemModel.ServiceType).FirstOrDefault
-                Dim lk As LKServiceTypeModel = oLKSCRVM.LKServiceTypeModel
-                LKServiceTypeViewModelCollection.vmLK.Remove(oLKSCRVM)
+                If Not IsNothing(oLKSCRVM) Then
+                    Dim lk As LKServiceTypeModel = oLKSCRVM.LKServiceTypeModel
+                    LKServiceTypeViewModelCollection.vmLK.Remove(oLKSCRVM)
+                End If
 
             End If
 
