@@ -159,6 +159,7 @@ Partial Public Class ServiceTypeViewModel
                 ' scanned only on first read or after the key has changed, for example when
                 ' another record is loaded.
                 If (m_EmailTemplateWaitingList_EmailTemplateLK Is Nothing) OrElse (m_EmailTemplateWaitingList_EmailTemplateLK.ID <> EmailTemplateWaitingList) Then
+                    m_EmailTemplateWaitingList_EmailTemplateLK = Nothing
                     ' Linear scan in list order. The first item with a matching ID wins, so
                     ' duplicate IDs resolve to the earliest entry.
                     For Each l In EmailTemplateLK
