@@ -145,6 +145,7 @@ Partial Public Class ServiceTypeViewModel
             ' comparison. The scan is linear and stops at the first match, so if two items
             ' share an ID the earlier one in EmailTemplateLK wins.
             If m_EmailTemplateStudyAccepted_EmailTemplateLK Is Nothing OrElse m_EmailTemplateStudyAccepted_EmailTemplateLK.ID <> EmailTemplateStudyAccepted Then
+                m_EmailTemplateStudyAccepted_EmailTemplateLK = Nothing
                 For Each itm In EmailTemplateLK
                     If itm.ID = EmailTemplateStudyAccepted Then
                         m_EmailTemplateStudyAccepted_EmailTemplateLK = itm
@@ -364,6 +365,7 @@ Partial Public Class ServiceTypeViewModel
             ' Same caching rule as the template lookup: scan UserLK only when the cache is
             ' empty or its ID differs from Manager, taking the first item whose ID matches.
             If m_Manager_UserLK Is Nothing OrElse m_Manager_UserLK.ID <> Manager Then
+                m_Manager_UserLK = Nothing
                 For Each itm In UserLK
                     If itm.ID = Manager Then
                         m_Manager_UserLK = itm
