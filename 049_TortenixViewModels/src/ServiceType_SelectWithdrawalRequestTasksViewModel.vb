@@ -134,7 +134,7 @@ Partial Public Class ServiceType_SelectWithdrawalRequestTasksViewModel
         Case 1
           Return True
         Case 2
-          If ViewMode = ViewModeEnum.View Then Return True
+          If ViewMode = ViewModeEnum.View AndAlso ServiceType = Guid.Empty Then Return False
           Return True
         Case Else
           Return False
