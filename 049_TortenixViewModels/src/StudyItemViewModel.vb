@@ -703,6 +703,7 @@ Partial Public Class StudyItemViewModel
                 ' The cached entry is reused while its ID still equals LedgerCode. Otherwise the
                 ' active list is scanned and the first entry with a matching ID is cached.
                 If m_LedgerCode_LedgerCodeLK Is Nothing OrElse m_LedgerCode_LedgerCodeLK.ID <> Me.LedgerCode Then
+                    m_LedgerCode_LedgerCodeLK = Nothing
                     If Not Me.ParentCollection Is Nothing Then
                         For Each LK As LKLedgerCodeViewModel In Me.ParentCollection.LedgerCodeLK
                             If LK.ID = Me.LedgerCode Then
@@ -881,9 +882,12 @@ Partial Public Class StudyItemViewModel
          Select Case PropertyName
              ' case can return lookup label messages
             Case "LedgerCode"
-                ' A new LedgerCode can point to another lookup entry, so the reference shown
-                ' through it is refreshed.
+                ' A new LedgerCode can point to another lookup entry, so the fields shown
+                ' through it are refreshed.
                 Me.RaisePropertyChanged("LedgerCode_LedgerCodeRef")
+                Me.RaisePropertyChanged("LedgerCode_DisplayName")
+                Me.RaisePropertyChanged("LedgerCode_LedgerCodeDsc")
+                Me.RaisePropertyChanged("LedgerCode_Archive")
     'TemplateSection Property change
     'TemplateSection Custom PropertyModified begin
     'TemplateSection Custom PropertyModified end
