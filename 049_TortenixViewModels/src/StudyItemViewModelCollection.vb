@@ -77,7 +77,7 @@ Public Class StudyItemViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         ' FirstOrDefault gives Nothing when no item has this ID.
         Dim vm As StudyItemViewModel = vmList.Where(Function(List) List.ID = ID).FirstOrDefault
-        vm.RaisePropertyChanged("")
+        If vm IsNot Nothing Then vm.RaisePropertyChanged("")
     End Sub
 
     ''' <summary>
@@ -260,7 +260,7 @@ Public Class StudyItemViewModelCollection
 
     Public ReadOnly Property Total_ColLabel As String
         Get
-            Return Language.GetLanguageString("Total ColLabel", "Total")
+            Return Language.GetLanguageString("Total_ColLabel", "Total")
         End Get
     End Property
 
