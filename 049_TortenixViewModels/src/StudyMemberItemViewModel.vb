@@ -331,8 +331,8 @@ Public Class StudyMemberItemViewModel
             ItemModel.MarkAsModified()
             If Attached Then ParentCollection.Modified = True
             Modified = True
-            ' Cost is not in the recalculation list in PropertyModified. Changing Cost alone
-            ' leaves GoodsValue as it was until a discount amount changes.
+            ' Cost is in the recalculation list in PropertyModified, so changing Cost also
+            ' recomputes GoodsValue.
             PropertyModified(NameOf(Cost), OldValue, True)
         End Set
     End Property
@@ -2969,15 +2969,15 @@ Public Class StudyMemberItemViewModel
 #Region " Table Constraints "
 
     ''' <summary>
-    ''' Recomputes the money fields when a discount amount changes. The base handler runs first.
-    ''' Only the names listed below start the recalculation. A change to Cost, GoodsValue or
+    ''' Recomputes the money fields when Cost or a discount amount changes. The base handler runs first.
+    ''' Only the names listed below start the recalculation. A change to GoodsValue or
     ''' VATValue passes straight through, which is also why the GoodsValue and VATValue assignments
     ''' inside this branch do not re-enter it.
     ''' </summary>
     Public Overrides Sub PropertyModified(Of T)(ByVal PropertyName As String, ByVal OldValue As T, Optional SetModified As Boolean = True)
         MyBase.PropertyModified(PropertyName, OldValue, SetModified)
         Select Case PropertyName
-            Case "DiscountCodeAmt", NameOf(Bursary1Amt), NameOf(Bursary2Amt), NameOf(OtherDiscount)
+            Case "DiscountCodeAmt", NameOf(Cost), NameOf(Bursary1Amt), NameOf(Bursary2Amt), NameOf(OtherDiscount)
                 ' Example: Cost 500, Bursary1Amt 100, Bursary2Amt 50 and OtherDiscount 25 give
                 ' TotalDiscount 175 and GoodsValue 325. Nothing clamps the result, so discounts
                 ' larger than Cost give a negative GoodsValue: Cost 100 with discounts of 150
@@ -2991,12 +2991,14 @@ Public Class StudyMemberItemViewModel
                 ' announced here for bindings to re-read them.
                 RaisePropertyChanged(NameOf(TotalDiscount))
                 RaisePropertyChanged(NameOf(TotalCharge))
-                ' This needs ParentCollection and its ParentRecordCardViewModel to be set, and the
-                ' record card must implement IBaseViewModel. For an item with no collection, or
-                ' with a record card of another kind, this line throws. The names raised belong to
+                ' This is skipped for an item with no collection or no record card. The record
+                ' card must implement IBaseViewModel; with a record card of another kind, this
+                ' line throws. The names raised belong to
                 ' StudyMemberViewModel, so the enrolment's own formatted totals refresh.
-                CType(ParentCollection.ParentRecordCardViewModel, IBaseViewModel).RaisePropertyChanged(NameOf(StudyMemberViewModel.TotalCharge_Formatted))
-                CType(ParentCollection.ParentRecordCardViewModel, IBaseViewModel).RaisePropertyChanged(NameOf(StudyMemberViewModel.TotalDiscount_Formatted))
+                If ParentRecordCardViewModel IsNot Nothing Then
+                    CType(ParentCollection.ParentRecordCardViewModel, IBaseViewModel).RaisePropertyChanged(NameOf(StudyMemberViewModel.TotalCharge_Formatted))
+                    CType(ParentCollection.ParentRecordCardViewModel, IBaseViewModel).RaisePropertyChanged(NameOf(StudyMemberViewModel.TotalDiscount_Formatted))
+                End If
         End Select
     End Sub
 
@@ -3071,8 +3073,8 @@ Public Class StudyMemberItemViewModel
     Public Overrides Async Function LoadLookups() As Task(Of Boolean)
         If Not LookupsLoaded Then
             ' The flag is set before the await, so a second call made while the lookup is running
-            ' skips the load. It stays True even when the lookup fails, so the load is not tried
-            ' again.
+            ' skips the load. It is cleared again when the lookup fails, so a later call retries
+            ' the load.
             LookupsLoaded = True
             Dim Proxy As New StudyItemProxy
             ' Because of ConfigureAwait(False), the code after this await, including the
@@ -3088,6 +3090,8 @@ Public Class StudyMemberItemViewModel
                 ' A failed lookup leaves an empty list rather than Nothing. StudyItem_StudyItemLK
                 ' then searches, finds nothing and does not take its early exit.
                 StudyItemLK = New List(Of LKStudyItemViewModel)
+                LookupsLoaded = False
+                DisplayErrorMessage("Lookup StudyItem", Reply.ErrorContext, Nothing)
             End If
             ' The list and the display name are notified after the list is replaced, so bindings
             ' re-read them against the new entries.
@@ -3095,8 +3099,8 @@ Public Class StudyMemberItemViewModel
             RaisePropertyChanged(NameOf(StudyItem_DisplayName))
             RaisePropertyChanged(NameOf(StudyItem_DisplayName))
         End If
-        ' Returns True whether or not the lookup succeeded.
-        Return True
+        ' Returns False when the lookup made by this call failed.
+        Return LookupsLoaded
     End Function
 
     Public Async Function EnsureStudyMember_StudyMemberLKLoaded() As Task
