@@ -208,6 +208,7 @@ Partial Public Class StudyMemberViewModel
           ' list is scanned again. Whenever a ParentCollection exists, its list is used instead
           ' of this card's LeaveReasonLK.
           If m_LeaveReason_LeaveReasonLK Is Nothing OrElse m_LeaveReason_LeaveReasonLK.ID <> LeaveReason Then
+            m_LeaveReason_LeaveReasonLK = Nothing
             If Not ParentCollection Is Nothing Then
               For Each conItem As LKLeaveReasonViewModel In ParentCollection.LeaveReasonLK
                 If conItem.ID = LeaveReason Then
