@@ -612,7 +612,7 @@ Partial Public Class StudyMemberViewModel
             Return m_ChangeRequests_IsExpanded
         End Get
         Set(value As Boolean)
-            If ChangePropertyValue(m_ChangeRequests_IsExpanded, value, "") Then RaisePropertyChanged("ChangeRequests_Expanded")
+            If ChangePropertyValue(m_ChangeRequests_IsExpanded, value, "") Then RaisePropertyChanged("ChangeRequests_IsExpanded")
         End Set
     End Property
 
@@ -921,10 +921,10 @@ Partial Public Class StudyMemberViewModel
         Set(value As String)
             ' The setter writes Status and then the LK model, in that order. ActivityStatusDsc
             ' reads the LK copy when no full model is loaded, so without the mirror the list would
-            ' keep showing the old status. The LK view model must be set before a status change.
+            ' keep showing the old status. The LK copy is written only when an LK view model is set.
             If ChangePropertyValue(Me.Status, value, "") Then
                 'Replicate in LK too (yuk!)
-                Me.LKStudyMemberViewModel.LKStudyMemberModel.Status = value
+                If Me.LKStudyMemberViewModel IsNot Nothing Then Me.LKStudyMemberViewModel.LKStudyMemberModel.Status = value
                 ' ActivityStatusDsc is derived from the status, so both names are raised, or bound
                 ' status text would go stale.
                 RaisePropertyChanged("ActivityStatus")
