@@ -68,16 +68,17 @@ Partial Public Class StudyMemberViewModel
         ' LookupsLoaded is set before the first Await, so a second call from another view made
         ' while this one is loading returns True at once without loading again, even though the
         ' lists may still be filling.
+        Dim _Loaded As Boolean = True
         If Me.LookupsLoaded = False Then
             'This can be call from multiple Views.
             Me.LookupsLoaded = True
 
 
             Dim _StudyProxy As New StudyProxy
-            ' ConfigureAwait(False) means the rest of this method, including the property
-            ' assignments and change notifications, may run off the caller's synchronization
+            ' Without ConfigureAwait the rest of this method, including the property
+            ' assignments and change notifications, resumes on the caller's synchronization
             ' context.
-            Dim _rcStudy As ServerLKModelListReplyContext(Of LKStudyModel) = Await _StudyProxy.StudyLookupAsync("", False).ConfigureAwait(False)
+            Dim _rcStudy As ServerLKModelListReplyContext(Of LKStudyModel) = Await _StudyProxy.StudyLookupAsync("", False)
             Dim _VMStudyList As New List(Of LKStudyViewModel)
             If _rcStudy.Success Then
                 For Each _LKStudy As LKStudyModel In _rcStudy.ModelList
@@ -93,6 +94,8 @@ Partial Public Class StudyMemberViewModel
                 ' On failure an empty list replaces any earlier one, so bound controls get an
                 ' empty list rather than stale entries.
                 Me.StudyLK = New List(Of LKStudyViewModel) 'Clear it
+                _Loaded = False
+                BaseViewModel.DisplayErrorMessage("Error Loading Study Lookup", _rcStudy.ErrorContext.ToString)
             End If
 
             ' Notify after assigning the list so display names are looked up again against the new
@@ -103,7 +106,7 @@ Partial Public Class StudyMemberViewModel
             Me.RaisePropertyChanged("Study_DisplayName")
 
             Dim _LeaveReasonProxy As New LeaveReasonProxy
-            Dim _rcLK As ServerLKModelListReplyContext(Of LKLeaveReasonModel) = Await _LeaveReasonProxy.LeaveReasonLookupAsync("", False).ConfigureAwait(False)
+            Dim _rcLK As ServerLKModelListReplyContext(Of LKLeaveReasonModel) = Await _LeaveReasonProxy.LeaveReasonLookupAsync("", False)
             Dim _VMLKList As New List(Of LKLeaveReasonViewModel)
             If _rcLK.Success Then
                 For Each _LKLeaveReason As LKLeaveReasonModel In _rcLK.ModelList
@@ -115,6 +118,8 @@ Partial Public Class StudyMemberViewModel
                 Me.LeaveReasonLK = _VMLKList
             Else
                 Me.LeaveReasonLK = New List(Of LKLeaveReasonViewModel) 'Clear it
+                _Loaded = False
+                BaseViewModel.DisplayErrorMessage("Error Loading LeaveReason Lookup", _rcLK.ErrorContext.ToString)
             End If
 
             Me.RaisePropertyChanged("AvailableLeaveReasonLK")
@@ -123,7 +128,7 @@ Partial Public Class StudyMemberViewModel
             Me.RaisePropertyChanged("LeaveReason_DisplayName")
 
             Dim _BursaryProxy As New BursaryProxy
-            Dim _rcBursary As ServerLKModelListReplyContext(Of LKBursaryModel) = Await _BursaryProxy.BursaryLookupAsync("", False).ConfigureAwait(False)
+            Dim _rcBursary As ServerLKModelListReplyContext(Of LKBursaryModel) = Await _BursaryProxy.BursaryLookupAsync("", False)
             Dim _VMBursaryList As New List(Of LKBursaryViewModel)
             If _rcBursary.Success Then
                 For Each _LKBursary As LKBursaryModel In _rcBursary.ModelList
@@ -135,6 +140,8 @@ Partial Public Class StudyMemberViewModel
                 Me.BursaryLK = _VMBursaryList
             Else
                 Me.BursaryLK = New List(Of LKBursaryViewModel) 'Clear it
+                _Loaded = False
+                BaseViewModel.DisplayErrorMessage("Error Loading Bursary Lookup", _rcBursary.ErrorContext.ToString)
             End If
 
             Me.RaisePropertyChanged("AvailableBursaryLK")
@@ -145,7 +152,7 @@ Partial Public Class StudyMemberViewModel
             Me.RaisePropertyChanged("Bursary2_DisplayName")
 
             Dim _ProxyVATCode As New VATCodeProxy
-            Dim _rcVATCode As ServerLKModelListReplyContext(Of LKVATCodeModel) = Await _ProxyVATCode.VATCodeLookupAsync("", False).ConfigureAwait(False)
+            Dim _rcVATCode As ServerLKModelListReplyContext(Of LKVATCodeModel) = Await _ProxyVATCode.VATCodeLookupAsync("", False)
             Dim _VMVATCodeList As New List(Of LKVATCodeViewModel)
             If _rcVATCode.Success Then
                 For Each _LKVATCode As LKVATCodeModel In _rcVATCode.ModelList
@@ -157,23 +164,26 @@ Partial Public Class StudyMemberViewModel
                 Me.VATCodeLK = _VMVATCodeList
             Else
                 Me.VATCodeLK = New List(Of LKVATCodeViewModel) 'Clear it
+                _Loaded = False
+                BaseViewModel.DisplayErrorMessage("Error Loading VATCode Lookup", _rcVATCode.ErrorContext.ToString)
             End If
 
             Me.RaisePropertyChanged("AvailableVATCodeLK")
             Me.RaisePropertyChanged("VATCode_DisplayName")
 
             Me.RaisePropertyChanged("VATCode_DisplayName")
+            If Not _Loaded Then Me.LookupsLoaded = False
         End If
 
-        ' This always returns True, whether the lookups failed or were already loaded.
-        Return True
+        ' This returns False when a lookup failed, and True when they loaded or were already loaded.
+        Return _Loaded
     End Function
 
     Public Async Function LoadListLookups(ByVal ListLookup As vmStudyMemberListLookupEnum) As Task
         Select Case ListLookup
             Case vmStudyMemberListLookupEnum.ContactTag
                 ' Tags load only while ContactTagLK is Nothing. A failed load leaves it Nothing,
-                ' so the next call tries again, unlike LoadLookups.
+                ' so the next call tries again.
                 If Me.ContactTagLK Is Nothing Then
                     Dim _ContactTagProxy As New ContactTagProxy
                     ' Without ConfigureAwait the code resumes on the caller's context, so the
