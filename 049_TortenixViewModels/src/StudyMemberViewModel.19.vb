@@ -94,7 +94,7 @@ Partial Public Class StudyMemberViewModel
         Dim vmServerReply = Await MyBase.AfterUpdateUserCode()
         ' Parent members are updated only once the item collection has been loaded. The
         ' parent's reply is what gets returned.
-        If StudyMemberItemViewModelCollection IsNot Nothing Then
+        If vmServerReply.Success AndAlso StudyMemberItemViewModelCollection IsNot Nothing Then
             vmServerReply = Await ParentCollection.UpdateMembersAsync()
         End If
         Return vmServerReply
