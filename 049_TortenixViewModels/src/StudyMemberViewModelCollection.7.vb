@@ -105,7 +105,7 @@ Partial Public Class StudyMemberViewModelCollection
                         End If
 
 
-                        Dim srcFin As ServerReplyContext = Await Me.FinanceManager.PrepareForFinancialTransaction(Me.CurrentListViewModel)
+                        Dim srcFin As ServerReplyContext = Await Me.FinanceManager.PrepareForFinancialTransaction(vm)
                         ' If preparation fails, this member is skipped with no message and the
                         ' loop goes on to the next one.
                         If srcFin.Success Then
