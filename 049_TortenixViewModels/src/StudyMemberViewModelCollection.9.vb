@@ -84,6 +84,11 @@ Partial Public Class StudyMemberViewModelCollection
 
             Dim LoadLookupDebtorReplyContext = Await StudyMemberViewModel.LoadLookupDebtorAsync()
 
+            If Not LoadLookupDebtorReplyContext.Success Then
+                ParentRecordCardViewModel.UpdateProgress += 1
+                Continue For
+            End If
+
             Dim DebtorEmail = StudyMemberViewModel.ActivityDebtor_Email
             Dim ActivitySubject = $"Revised Link for Place Available on {StudyDsc}"
             Dim ActivityDebtorName = StudyMemberViewModel.ActivityDebtor_FirstName
