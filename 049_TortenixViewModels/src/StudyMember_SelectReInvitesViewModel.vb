@@ -707,7 +707,6 @@ Public Class StudyMember_SelectReInvitesViewModel
             If value = False Then
                 ZendevioContactID = Nothing
             Else
-                ZendevioContactID = Nothing
             End If
             RaisePropertyChanged("ZendevioContactID_IsChecked")
             RaisePropertyChanged("ZendevioContactID_Visible")
@@ -802,8 +801,8 @@ Public Class StudyMember_SelectReInvitesViewModel
     End Property
     Public ReadOnly Property PupilFirstName_ToolTip As String
         Get
-            Dim value As String = UserDefinedToolTip("FirstName")
-            If value = "" Then value = "Enter FirstName"
+            Dim value As String = UserDefinedToolTip("PupilFirstName")
+            If value = "" Then value = "Enter PupilFirstName"
             Return value
         End Get
     End Property
