@@ -598,7 +598,6 @@ Partial Public Class StudyPaymentViewModel
       If value = False Then
         PaymentTransaction = Nothing
       Else
-        PaymentTransaction = Nothing
       End If
       ' Visible is raised too because, in View mode, visibility depends on whether
       ' PaymentTransaction is null.
