@@ -267,6 +267,7 @@ Partial Public Class StudyViewModel
 				' changed ServiceType is picked up on the next read without any explicit
 				' reset.
 				If m_ServiceType_ServiceTypeLK Is Nothing OrElse m_ServiceType_ServiceTypeLK.ID <> ServiceType Then
+					m_ServiceType_ServiceTypeLK = Nothing
 					For Each liLK In ServiceTypeLK
 						If liLK.ID = ServiceType Then
 							m_ServiceType_ServiceTypeLK = liLK
