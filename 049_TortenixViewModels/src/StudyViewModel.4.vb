@@ -644,6 +644,7 @@ Partial Public Class StudyViewModel
                 ' changes from 3 to 5, one read scans VATCodeLK in order for ID 5, and later
                 ' reads with VATCode 5 skip the scan.
                 If m_VATCode_VATCodeLK Is Nothing OrElse m_VATCode_VATCodeLK.ID <> VATCode Then
+                    m_VATCode_VATCodeLK = Nothing
                     For Each lookupItem As LKVATCodeViewModel In VATCodeLK
                         If lookupItem.ID = VATCode Then
                             m_VATCode_VATCodeLK = lookupItem
