@@ -29,7 +29,7 @@ Partial Public Class StudyViewModel
                                              For Each member As StudyMemberViewModel In StudyMemberViewModelCollection.vmFilteredList.Cast(Of StudyMemberViewModel) _
                                                                          .Where(Function(x) x.Status <> "P")
                                                  Select Case member.Status
-                                                     Case "E", "O", "A"
+                                                     Case "E", "O", "A", "F"
                                                      Case Else
                                                          allowed = False
                                                          Exit For
