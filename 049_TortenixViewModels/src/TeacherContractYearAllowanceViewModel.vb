@@ -493,6 +493,7 @@ Public Property TeacherContractYear_TeacherContractYearLK() As LKTeacherContract
             ' stops at the first row with a matching ID. If IDs repeat in the list, the earliest
             ' row wins.
             If m_TeacherContractYear_TeacherContractYearLK Is Nothing OrElse m_TeacherContractYear_TeacherContractYearLK.ID <> TeacherContractYear Then
+                m_TeacherContractYear_TeacherContractYearLK = Nothing
                 ' An attached parent's list takes priority over this item's own field. This
                 ' mirrors the TeacherContractYearLK getter, which also ignores
                 ' m_TeacherContractYearLK while ParentCollection is set.
