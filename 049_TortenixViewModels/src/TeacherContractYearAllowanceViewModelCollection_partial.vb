@@ -67,8 +67,8 @@ Partial Public Class TeacherContractYearAllowanceViewModelCollection
         ' A new ViewModel is created around a new Model. The user will then enter details about 
         ' the new object. 
         Dim NewTeacherContractYearAllowanceViewModel As New TeacherContractYearAllowanceViewModel(Me, True)
-        ' RefreshModifiedItem finds items by this ID, so it holds the model's Allowance value.
-        NewTeacherContractYearAllowanceViewModel.ID = TeacherContractYearAllowanceModel.Allowance
+        ' RefreshModifiedItem finds items by this ID, so it holds the model's own ID value.
+        NewTeacherContractYearAllowanceViewModel.ID = TeacherContractYearAllowanceModel.TeacherContractYearAllowance
         NewTeacherContractYearAllowanceViewModel.ItemModelBase = TeacherContractYearAllowanceModel
 
         Return NewTeacherContractYearAllowanceViewModel
