@@ -35,16 +35,15 @@ Partial Public Class TeacherContractYearViewModel
             Dim oldValue = ItemModel.Week53Hours
             If ChangePropertyValue(ItemModel.Week53Hours, value, "Week53Hours") Then
                 RaisePropertyChanged("Week53Hours")
+                ' The model and the screen are marked modified only when ChangePropertyValue
+                ' reports a change, so assigning the same value leaves the record as it was.
+                ItemModel.MarkAsModified()
+                ' An attached item also flags its parent collection, so the containing list knows
+                ' it holds unsaved edits.
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
+                PropertyModified(Of Byte)("Week53Hours", oldValue, True)
             End If
-            ' The model and the screen are marked modified even when ChangePropertyValue
-            ' reports no change, so assigning the same value still flags the record as
-            ' unsaved.
-            ItemModel.MarkAsModified()
-            ' An attached item also flags its parent collection, so the containing list knows
-            ' it holds unsaved edits.
-            If Attached Then ParentCollection.Modified = True
-            Modified = True
-            PropertyModified(Of Byte)("Week53Hours", oldValue, True)
         End Set
     End Property
     Public ReadOnly Property Week53Hours_Label As String
@@ -270,6 +269,7 @@ Partial Public Class TeacherContractYearViewModel
                 ' The cached lookup item is reused while its ID matches AcademicYear. The list
                 ' is searched again only when nothing is cached or the ID has changed.
                 If m_AcademicYear_AcademicYearLK Is Nothing OrElse m_AcademicYear_AcademicYearLK.ID <> AcademicYear Then
+                    m_AcademicYear_AcademicYearLK = Nothing
                     If ParentCollection IsNot Nothing Then
                         For Each LKitem In ParentCollection.AcademicYearLK
                             If LKitem.ID = AcademicYear Then
@@ -298,7 +298,7 @@ Partial Public Class TeacherContractYearViewModel
                     AcademicYear = m_AcademicYear_AcademicYearLK.ID
                     ' An attached item flags only its parent collection here, while a detached
                     ' item flags itself. This differs from the Week53Hours setter, which
-                    ' always flags the item.
+                    ' flags both on a change.
                     If Attached Then
                         ParentCollection.Modified = True
                     Else
