@@ -259,6 +259,7 @@ Public Class TeacherContractYearViewModelCollection
         If syncList.Count > 0 Then
             ServerReply = Await proxy.UpdateTeacherContractYearListToSyncAsync(True, syncList, False)
             If ServerReply.Success = False Then
+                If Me.ParentRecordCardViewModel IsNot Nothing Then Me.ParentRecordCardViewModel.UpdateProgress += 1
                 Return ServerReply
             End If
         End If
@@ -266,6 +267,7 @@ Public Class TeacherContractYearViewModelCollection
         If listDeleted.Count > 0 Then
             ServerReply = Await proxy.DeleteTeacherContractYearListToSyncAsync(True, listDeleted, False)
             If ServerReply.Success = False Then
+                If Me.ParentRecordCardViewModel IsNot Nothing Then Me.ParentRecordCardViewModel.UpdateProgress += 1
                 Return ServerReply
             End If
         End If
@@ -299,14 +301,14 @@ Public Class TeacherContractYearViewModelCollection
 
     Public Overrides Async Function LoadLookups() As Task(Of Boolean)
 
-        ' The flag is set before the first await, so a second call made while loading returns
-        ' True before AcademicYearLK is filled. Callers store the result back into
+        ' The flag is set before the first await, but in local mode a call only returns early
+        ' once AcademicYearLK is filled. Callers store the result back into
         ' LookupsLoaded, and it is always True.
-        If Me.LookupsLoaded = True Then Return True
+        If Me.LookupsLoaded = True AndAlso (IsDependancyViewModel OrElse m_AcademicYearLK IsNot Nothing) Then Return True
         Me.LookupsLoaded = True
 
-        ' In dependency mode the flag is still set, so a later switch to local mode would not
-        ' load anything.
+        ' In dependency mode the flag is still set; a later switch to local mode still loads
+        ' because the local list is unset.
         If IsDependancyViewModel Then Return True
         Dim proxy As New AcademicYearProxy
 
