@@ -10,6 +10,7 @@ Public Class LKContactActivityViewModelCollection
 
 #Region " Properties "
     Private m_vmLK As ObservableCollection(Of LKContactActivityViewModel)
+    Private m_LoadingFilter As String
 
     Public Property vmLK As ObservableCollection(Of LKContactActivityViewModel)
         Get
@@ -67,9 +68,16 @@ Public Class LKContactActivityViewModelCollection
                         ' A server search starts only once the filter has at least three
                         ' characters. Single quotes are doubled for the query text, so O'Br
                         ' becomes Subject like 'O''Br%'.
-                        If Me.LKFilter.Length >= 3 Then
+                        ' Reads made while a search for the same filter is running start no other.
+                        If Me.LKFilter.Length >= 3 AndAlso Me.LKFilter <> m_LoadingFilter Then
+                            Dim Filter As String = Me.LKFilter
+                            m_LoadingFilter = Filter
                             Task.Run(Async Function()
-                                         Await Me.LoadLookupItemsAsync("Subject like '" & Me.LKFilter.Replace("'", "''") & "%'", False)
+                                         Try
+                                             Await Me.LoadLookupItemsAsync("Subject like '" & Filter.Replace("'", "''") & "%'", False)
+                                         Finally
+                                             If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                         End Try
                                          ' The load runs in the background, so bound views must be
                                          ' told to read this property again.
                                          Me.RaisePropertyChanged("vmFilteredLK")
@@ -86,7 +94,7 @@ Public Class LKContactActivityViewModelCollection
                 'If we have any locally stored items that begin with the filter characters, then
                 'just return those
                 '***********************************************************************************
-                Dim LK As IEnumerable(Of LKContactViewModel) = Me.GetFilteredLKList
+                Dim LK As IEnumerable(Of LKContactActivityViewModel) = Me.GetFilteredLKList
                 If LK IsNot Nothing Then Return LK
 
                 '***********************************************************************************

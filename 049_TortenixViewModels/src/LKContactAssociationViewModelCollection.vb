@@ -28,7 +28,7 @@ Public Class LKContactAssociationViewModelCollection
     ReadOnly Property vmFilteredLK() As IEnumerable(Of LKContactAssociationViewModel)
         Get
             Try
-                Dim ReturnList As IEnumerable(Of LKContactViewModel)
+                Dim ReturnList As IEnumerable(Of LKContactAssociationViewModel)
                 If vmLK Is Nothing Then
                     If Not LoadLargeTableLKRecords() Then
                         ' A server load starts only once at least three characters are typed.
