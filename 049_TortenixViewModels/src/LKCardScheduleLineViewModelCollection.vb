@@ -31,12 +31,20 @@ Public Class LKCardScheduleLineViewModelCollection : Inherits LKBaseViewModelCol
                         If LKFilter.Length < 3 Then
                             Return Nothing
                         End If
+                        ' Reads made while a search for the same filter is running start no other.
+                        If LKFilter = m_LoadingFilter Then Return Nothing
+                        Dim Filter As String = LKFilter
+                        m_LoadingFilter = Filter
                         ' The task is not awaited, so the getter returns at once.
                         Task.Run(Async Function()
                                      ' Doubling quotes keeps the filter inside the literal.
                                      ' For example, O'B becomes CardSchedule like 'O''B%', a
                                      ' prefix match.
-                                     Await LoadLookupItemsAsync(String.Concat("CardSchedule like '", LKFilter.Replace("'", "''"), "%'"))
+                                     Try
+                                         Await LoadLookupItemsAsync(String.Concat("CardSchedule like '", Filter.Replace("'", "''"), "%'"))
+                                     Finally
+                                         If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                     End Try
                                      RaisePropertyChanged("vmFilteredLK")
                                  End Function).ConfigureAwait(False)
                     End If
@@ -63,6 +71,7 @@ Public Class LKCardScheduleLineViewModelCollection : Inherits LKBaseViewModelCol
     End Property
 
     Private m_vmLK As ObservableCollection(Of LKCardScheduleLineViewModel)
+    Private m_LoadingFilter As String
     Public Property vmLK As ObservableCollection(Of LKCardScheduleLineViewModel)
         Get
             Return m_vmLK

@@ -12,6 +12,7 @@ Public Class LKCardTransactionViewModelCollection
 #Region "Properties"
 
     Private m_vmLK As ObservableCollection(Of LKCardTransactionViewModel)
+    Private m_LoadingFilter As String
 
 #End Region
 
@@ -27,7 +28,10 @@ Public Class LKCardTransactionViewModelCollection
                 If vmLK Is Nothing Then
                     If Not LoadLargeTableLKRecords() Then
                         ' Fewer than three typed characters never start a server load.
-                        If LKFilter.Length >= 3 Then
+                        ' Reads made while a search for the same filter is running start no other.
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim Filter As String = LKFilter
+                            m_LoadingFilter = Filter
                             ' The load runs in the background while this getter returns
                             ' Nothing. Raising the change afterwards makes bindings read the
                             ' property again, and by then vmLK is set.
@@ -36,10 +40,12 @@ Public Class LKCardTransactionViewModelCollection
                                          ' inside the predicate's string literal. The trailing
                                          ' % matches debtor names that start with the filter.
                                          Try
-                                             Await LoadLookupItemsAsync($"Debtor like '{LKFilter.Replace("'", "''")}%'")
+                                             Await LoadLookupItemsAsync($"Debtor like '{Filter.Replace("'", "''")}%'")
                                              RaisePropertyChanged(NameOf(vmFilteredLK))
                                          Catch ex As Exception
                                              BaseViewModel.DisplayErrorMessage("Lookup Card Transaction", ex)
+                                         Finally
+                                             If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
                                          End Try
                                      End Function).ConfigureAwait(False)
                         End If

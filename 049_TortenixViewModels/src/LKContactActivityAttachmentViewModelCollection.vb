@@ -13,6 +13,7 @@ Public Class LKContactActivityAttachmentViewModelCollection
 
 #Region "Local Variables"
     Private m_vmLK As ObservableCollection(Of LKContactActivityAttachmentViewModel)
+    Private m_LoadingFilter As String
 #End Region
 
 #Region "Public Methods"
@@ -26,14 +27,21 @@ Public Class LKContactActivityAttachmentViewModelCollection
                 If vmLK Is Nothing Then
                     If Not LoadLargeTableLKRecords() Then
                         ' Below three characters no query is sent and the list stays empty.
-                        If LKFilter.Length >= 3 Then
+                        ' Reads made while a search for the same filter is running start no other.
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim Filter As String = LKFilter
+                            m_LoadingFilter = Filter
                             ' The load runs in the background, so this read returns Nothing
                             ' and the later change notice makes bindings read the list again.
                             Call Task.Run(Async Function() As Task
                                               ' Single quotes are doubled so the typed text stays
                                               ' a literal inside the quoted predicate, e.g.
                                               ' O'Brien becomes AttachmentName like 'O''Brien%'.
-                                              Await LoadLookupItemsAsync("AttachmentName like '" & LKFilter.Replace("'", "''") & "%'", False)
+                                              Try
+                                                  Await LoadLookupItemsAsync("AttachmentName like '" & Filter.Replace("'", "''") & "%'", False)
+                                              Finally
+                                                  If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                              End Try
                                               RaisePropertyChanged("vmFilteredLK")
                                           End Function).ConfigureAwait(False)
                         End If

@@ -18,10 +18,13 @@ Public Class LKContactActivityEventViewModelCollection : Inherits LKBaseViewMode
 					'load small tables on main thread
 					If Not LoadLargeTableLKRecords() Then
 						'do not filter short Lookup Tables
-						If LKFilter.Length >= 3 Then
+						' Reads made while a search for the same filter is running start no other.
+						If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+							Dim Filter As String = LKFilter
+							m_LoadingFilter = Filter
 							' The load runs on a worker thread and this getter returns Nothing
 							' now; vmFilteredLK is raised again once the load finishes.
-							Dim t = Task.Run(AddressOf LoadSmallTableLKRecordsAsync).ConfigureAwait(False)
+							Dim t = Task.Run(Function() LoadSmallTableLKRecordsAsync(Filter)).ConfigureAwait(False)
 						End If
 					End If
 
@@ -89,10 +92,16 @@ Public Class LKContactActivityEventViewModelCollection : Inherits LKBaseViewMode
 		vmLK = Nothing
 	End Sub
 
-	Private Async Function LoadSmallTableLKRecordsAsync() As Task
+	Private m_LoadingFilter As String
+
+	Private Async Function LoadSmallTableLKRecordsAsync(Filter As String) As Task
 		' Single quotes in the typed prefix are doubled so the text stays inside the quoted
 		' pattern; the trailing % matches entries that start with the prefix.
-		Await LoadLookupItemsAsync("EventType like '" & LKFilter.Replace("'", "''") & "%'", False).ConfigureAwait(False)
+		Try
+			Await LoadLookupItemsAsync("EventType like '" & Filter.Replace("'", "''") & "%'", False).ConfigureAwait(False)
+		Finally
+			If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+		End Try
 		RaisePropertyChanged("vmFilteredLK")
 	End Function
 

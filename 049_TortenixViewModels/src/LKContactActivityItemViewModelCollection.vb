@@ -10,9 +10,16 @@ Public Class LKContactActivityItemViewModelCollection
         Get
             Try
                 If vmLK Is Nothing Then
-                    If (LoadLargeTableLKRecords() = False) AndAlso (Me.LKFilter.Length >= 3) Then
+                    ' Reads made while a search for the same filter is running start no other.
+                    If (LoadLargeTableLKRecords() = False) AndAlso (Me.LKFilter.Length >= 3) AndAlso Me.LKFilter <> m_LoadingFilter Then
+                        Dim Filter As String = Me.LKFilter
+                        m_LoadingFilter = Filter
                         Task.Run(Async Function()
-                                     Await LoadLookupItemsAsync("ContactActivity like " + "'" + Me.LKFilter.Replace("'", "''") + "%'")
+                                     Try
+                                         Await LoadLookupItemsAsync("ContactActivity like " + "'" + Filter.Replace("'", "''") + "%'")
+                                     Finally
+                                         If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                     End Try
                                      RaisePropertyChanged("vmFilteredLK")
                                  End Function).ConfigureAwait(False)
                     End If
@@ -36,6 +43,7 @@ Public Class LKContactActivityItemViewModelCollection
     End Property
 
     Private m_vmLK As ObservableCollection(Of LKContactActivityItemViewModel)
+    Private m_LoadingFilter As String
     Public Property vmLK() As ObservableCollection(Of LKContactActivityItemViewModel)
         Get
             Return m_vmLK

@@ -24,6 +24,7 @@ Public Class LKContactConsentViewModelCollection
     ''' </summary>
     ''' <remarks>This is an observable collection of LKContactConsentViewModels.</remarks>
     Private m_vmLK As ObservableCollection(Of LKContactConsentViewModel)
+    Private m_LoadingFilter As String
 
     ''' <summary>
     ''' Returns Nothing until vmLK is loaded. When vmLK is Nothing, LoadLargeTableLKRecords returns
@@ -35,12 +36,19 @@ Public Class LKContactConsentViewModelCollection
             Try
                 If vmLK Is Nothing Then
                     If Not LoadLargeTableLKRecords() Then
-                        If Not Me.LKFilter.Length < 3 Then
+                        ' Reads made while a search for the same filter is running start no other.
+                        If Not Me.LKFilter.Length < 3 AndAlso Me.LKFilter <> m_LoadingFilter Then
+                            Dim Filter As String = Me.LKFilter
+                            m_LoadingFilter = Filter
                             Task.Run(Async Function()
                                          ' Single quotes in the filter are doubled so it stays
                                          ' inside the quoted like pattern: O'Brien becomes
                                          ' 'O''Brien%'.
-                                         Await LoadLookupItemsAsync(String.Concat("ContactID like '", Replace(LKFilter, "'", "''"), "%'"), False)
+                                         Try
+                                             Await LoadLookupItemsAsync(String.Concat("ContactID like '", Replace(Filter, "'", "''"), "%'"), False)
+                                         Finally
+                                             If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                         End Try
                                          ' Raised once the load completes so bound views read the
                                          ' property again and pick up the loaded list.
                                          RaisePropertyChanged("vmFilteredLK")

@@ -42,6 +42,7 @@ Public Class LKContactViewModelCollection : Inherits LKBaseViewModelCollection
 
     End Sub
     Private m_vmLK As ObservableCollection(Of LKContactViewModel)
+    Private m_LoadingFilter As String
 
     Public Sub SetSelected(Index As Integer)
         If Index = -1 Then
@@ -207,9 +208,15 @@ Public Class LKContactViewModelCollection : Inherits LKBaseViewModelCollection
 
         If WhereClause = "" Then
             vmLK = Nothing
-        Else
+        ElseIf WhereClause <> m_LoadingFilter Then
+            ' Reads made while a search for the same filter is running start no other.
+            m_LoadingFilter = WhereClause
             Task.Run(Async Function()
-                         Await LoadLookupItemsAsync(WhereClause, False)
+                         Try
+                             Await LoadLookupItemsAsync(WhereClause, False)
+                         Finally
+                             If m_LoadingFilter = WhereClause Then m_LoadingFilter = Nothing
+                         End Try
                          RaisePropertyChanged("vmFilteredLK")
                      End Function).ConfigureAwait(False)
         End If

@@ -12,8 +12,11 @@ Public Class LKDLInvoiceLineViewModelCollection
             Try
                 If VMLK Is Nothing Then
                     If Not LoadLargeTableLKRecords() Then
-                        If LKFilter.Length >= 3 Then
-                            Task.Run(AddressOf LKFilterChangedLoadAsync).ConfigureAwait(False)
+                        ' Reads made while a search for the same filter is running start no other.
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim Filter As String = LKFilter
+                            m_LoadingFilter = Filter
+                            Task.Run(Function() LKFilterChangedLoadAsync(Filter)).ConfigureAwait(False)
                         End If
                     End If
 
@@ -87,8 +90,14 @@ Public Class LKDLInvoiceLineViewModelCollection
         VMLK = Nothing
     End Sub
 
-    Private Async Function LKFilterChangedLoadAsync() As Task
-        Await LoadLookupItemsAsync("TransID like '" & LKFilter.Replace("'", "''") & "%'", False)
+    Private m_LoadingFilter As String
+
+    Private Async Function LKFilterChangedLoadAsync(Filter As String) As Task
+        Try
+            Await LoadLookupItemsAsync("TransID like '" & Filter.Replace("'", "''") & "%'", False)
+        Finally
+            If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+        End Try
         RaisePropertyChanged("VMFilteredLK")
     End Function
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
