@@ -1803,12 +1803,12 @@ Implements ILKDebtorViewModel
             End If
         End Get
         Set(value As String)
-            ' This assumes the contact model has already loaded. The value is stored without the
+            ' Nothing is written until the contact model has loaded. The value is stored without the
             ' "@" that the getter adds, so setting "abc" or "@abc" makes the getter return "@abc".
             If value IsNot Nothing AndAlso value.StartsWith("@", StringComparison.Ordinal) Then
                 value = value.Substring(1)
             End If
-            If ChangePropertyValue(ZendevioContactModel.ZendevioName, value, "") = True Then
+            If ZendevioContactModel IsNot Nothing AndAlso ChangePropertyValue(ZendevioContactModel.ZendevioName, value, "") = True Then
                 RaisePropertyChanged("ZendevioName")
                 RaisePropertyChanged("ZendevioName_Visible")
             End If
