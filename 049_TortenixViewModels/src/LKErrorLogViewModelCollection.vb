@@ -103,6 +103,7 @@ Partial Public Class LKErrorLogViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If vmLK Is Nothing Then Exit Sub
         Dim c As LKErrorLogViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
         If c Is Nothing Then Exit Sub
         c.LookupChanged("")
