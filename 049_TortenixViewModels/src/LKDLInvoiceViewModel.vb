@@ -90,8 +90,8 @@ Public Class LKDLInvoiceViewModel
 
 		Public ReadOnly Property [TransDate] As Global.System.DateTime Implements ILKDLInvoiceViewModel.TransDate
 			Get
-				If Bootstrapper.isDesignMode Then Return CDate("01-Jan-2000")
-				If LKDLInvoiceModel Is Nothing Then Return CDate("01-Jan-2000")
+				If Bootstrapper.isDesignMode Then Return New Date(2000, 1, 1)
+				If LKDLInvoiceModel Is Nothing Then Return New Date(2000, 1, 1)
 				Return If(Me.LKDLInvoiceModel Is Nothing, Nothing, Me.LKDLInvoiceModel.TransDate)
 			End Get
 		End Property
