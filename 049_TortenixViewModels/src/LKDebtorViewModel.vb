@@ -264,9 +264,9 @@ Implements ILKDebtorViewModel
     Public ReadOnly Property DebtAllowanceDate As Date? Implements ILKDebtorViewModel.DebtAllowanceDate
         Get
             If Bootstrapper.isDesignMode = True OrElse LKDebtorModel Is Nothing Then
-                ' This string literal is converted to a date at runtime by VB's implicit
-                ' conversion. It is used only for the designer or when no record is loaded.
-                Return "01-Jan-2000"
+                ' The placeholder date is built from its year, month and day, so no culture is
+                ' involved. It is used only for the designer or when no record is loaded.
+                Return New Date(2000, 1, 1)
             Else
 
                 ' An empty date stays Nothing so that the formatting and visibility checks can
@@ -638,7 +638,7 @@ Implements ILKDebtorViewModel
     Public ReadOnly Property DDStartDate As Date? Implements ILKDebtorViewModel.DDStartDate
         Get
             If Bootstrapper.isDesignMode = True OrElse LKDebtorModel Is Nothing Then
-                Return "01-Jan-2000"
+                Return New Date(2000, 1, 1)
             Else
 
                 If LKDebtorModel.DDStartDate.HasValue = True Then
@@ -708,7 +708,7 @@ Implements ILKDebtorViewModel
     Public ReadOnly Property GiftAidAgreementDate As Date? Implements ILKDebtorViewModel.GiftAidAgreementDate
         Get
             If Bootstrapper.isDesignMode = True OrElse LKDebtorModel Is Nothing Then
-                Return "01-Jan-2000"
+                Return New Date(2000, 1, 1)
             Else
 
                 If LKDebtorModel.GiftAidAgreementDate.HasValue = True Then
