@@ -252,7 +252,7 @@ Public Class LKEventDelegateViewModel
         Get
             ' Sample date for the designer. At run time non-nullable dates come straight from the
             ' model.
-            If Bootstrapper.isDesignMode OrElse LKEventDelegateModel Is Nothing Then Return CDate("01-Jan-2000")
+            If Bootstrapper.isDesignMode OrElse LKEventDelegateModel Is Nothing Then Return New Date(2000, 1, 1)
             Return LKEventDelegateModel.StartDate
         End Get
     End Property
@@ -296,7 +296,7 @@ Public Class LKEventDelegateViewModel
         Get
             ' The design sample is a real date, so FinishDate_Formatted and Context visibility
             ' both show a value in the designer. At run time an empty model value stays Nothing.
-            If Bootstrapper.isDesignMode OrElse LKEventDelegateModel Is Nothing Then Return CDate("01-Jan-2000")
+            If Bootstrapper.isDesignMode OrElse LKEventDelegateModel Is Nothing Then Return New Date(2000, 1, 1)
             If LKEventDelegateModel.FinishDate.HasValue Then Return LKEventDelegateModel.FinishDate
             Return Nothing
         End Get
@@ -341,7 +341,7 @@ Public Class LKEventDelegateViewModel
 
     Public ReadOnly Property LeaveRequestDate As Date? Implements ILKEventDelegateViewModel.LeaveRequestDate
         Get
-            If Bootstrapper.isDesignMode OrElse LKEventDelegateModel Is Nothing Then Return CDate("01-Jan-2000")
+            If Bootstrapper.isDesignMode OrElse LKEventDelegateModel Is Nothing Then Return New Date(2000, 1, 1)
             If LKEventDelegateModel.LeaveRequestDate.HasValue Then Return LKEventDelegateModel.LeaveRequestDate
             Return Nothing
         End Get
@@ -477,7 +477,7 @@ Public Class LKEventDelegateViewModel
 
     Public ReadOnly Property ApplicationDateTime As Date Implements ILKEventDelegateViewModel.ApplicationDateTime
         Get
-            If Bootstrapper.isDesignMode OrElse LKEventDelegateModel Is Nothing Then Return CDate("01-Jan-2000")
+            If Bootstrapper.isDesignMode OrElse LKEventDelegateModel Is Nothing Then Return New Date(2000, 1, 1)
             Return LKEventDelegateModel.ApplicationDateTime
         End Get
     End Property
@@ -1269,7 +1269,7 @@ Public Class LKEventDelegateViewModel
 
     Public ReadOnly Property OfferDate As Date? Implements ILKEventDelegateViewModel.OfferDate
         Get
-            If Bootstrapper.isDesignMode OrElse LKEventDelegateModel Is Nothing Then Return CDate("01-Jan-2000")
+            If Bootstrapper.isDesignMode OrElse LKEventDelegateModel Is Nothing Then Return New Date(2000, 1, 1)
             If LKEventDelegateModel.OfferDate.HasValue Then Return LKEventDelegateModel.OfferDate
             Return Nothing
         End Get
@@ -1311,7 +1311,7 @@ Public Class LKEventDelegateViewModel
 
     Public ReadOnly Property InviteDate As Date? Implements ILKEventDelegateViewModel.InviteDate
         Get
-            If Bootstrapper.isDesignMode OrElse LKEventDelegateModel Is Nothing Then Return CDate("01-Jan-2000")
+            If Bootstrapper.isDesignMode OrElse LKEventDelegateModel Is Nothing Then Return New Date(2000, 1, 1)
             If LKEventDelegateModel.InviteDate.HasValue Then Return LKEventDelegateModel.InviteDate
             Return Nothing
         End Get
@@ -1353,7 +1353,7 @@ Public Class LKEventDelegateViewModel
 
     Public ReadOnly Property ChangeRequestDate As Date? Implements ILKEventDelegateViewModel.ChangeRequestDate
         Get
-            If Bootstrapper.isDesignMode OrElse LKEventDelegateModel Is Nothing Then Return CDate("01-Jan-2000")
+            If Bootstrapper.isDesignMode OrElse LKEventDelegateModel Is Nothing Then Return New Date(2000, 1, 1)
             If LKEventDelegateModel.ChangeRequestDate.HasValue Then Return LKEventDelegateModel.ChangeRequestDate
             Return Nothing
         End Get
