@@ -67,9 +67,7 @@ Public Class LKGroupMemberBillingViewModelCollection
 
     End Sub
     Public Overrides Sub RefreshModifiedItem(ByVal ID As System.Guid)
-        ' The ID must be present in vmLK. Otherwise FirstOrDefault gives Nothing and the call
-        ' throws.
-        Me.vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        Me.vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
     Public Async Overrides Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMaster As Boolean = False) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
