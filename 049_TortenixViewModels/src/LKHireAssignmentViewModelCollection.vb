@@ -6,6 +6,7 @@ Imports Tortenix.DataProxy
 Public Class LKHireAssignmentViewModelCollection
     Inherits LKBaseViewModelCollection
     Private m_vmLK As ObservableCollection(Of LKHireAssignmentViewModel)
+    Private m_LoadingFilter As String
     ''' <summary>
     ''' Returns Nothing until vmLK is loaded, and may start that load as a side effect of being
     ''' read.
@@ -16,10 +17,12 @@ Public Class LKHireAssignmentViewModelCollection
                 If vmLK Is Nothing Then
                     If LoadLargeTableLKRecords() = False Then
                         ' -- Load via LKFilter if String length is 3 or more chars
-                        If LKFilter.Length >= 3 Then
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim sFilter As String = LKFilter
+                            m_LoadingFilter = sFilter
                             ' The load is not awaited; when it finishes it raises vmFilteredLK
                             ' changed, so bindings read again.
-                            Task.Run(Function() LoadFilteredLookupItemsAsync()).ConfigureAwait(False)
+                            Task.Run(Function() LoadFilteredLookupItemsAsync(sFilter)).ConfigureAwait(False)
                         End If
                     End If
                     Return Nothing
@@ -85,10 +88,16 @@ Public Class LKHireAssignmentViewModelCollection
         ' Clearing vmLK makes the next read of vmFilteredLK load again.
         vmLK = Nothing
     End Sub
-    Private Async Function LoadFilteredLookupItemsAsync() As Task
-        ' Single quotes are doubled to keep the filter inside the string literal, e.g. O'Neil
-        ' becomes O''Neil; the % makes it a prefix match.
-        Await LoadLookupItemsAsync("DateProvided like '" & Replace(LKFilter, "'", "''") & "%'", False)
+    Private Async Function LoadFilteredLookupItemsAsync(sFilter As String) As Task
+        Try
+            ' Single quotes are doubled to keep the filter inside the string literal, e.g. O'Neil
+            ' becomes O''Neil; the % makes it a prefix match.
+            Await LoadLookupItemsAsync("DateProvided like '" & Replace(sFilter, "'", "''") & "%'", False)
+        Finally
+            If m_LoadingFilter = sFilter Then m_LoadingFilter = Nothing
+        End Try
+        ' A result for a filter that has since changed is dropped.
+        If sFilter <> LKFilter Then vmLK = Nothing
         RaisePropertyChanged("vmFilteredLK")
     End Function
 
