@@ -36,6 +36,7 @@ Public Class LKHireViewModelCollection
     End Function
 
     Private m_vmLK As ObjectModel.ObservableCollection(Of LKHireViewModel)
+    Private m_LoadingFilter As String
     Public Property vmLK As ObjectModel.ObservableCollection(Of LKHireViewModel)
         Get
             Return m_vmLK
@@ -79,8 +80,10 @@ Public Class LKHireViewModelCollection
                     ' characters, a background load starts and then raises vmFilteredLK again so
                     ' bindings re-read it.
                     If Not LoadLargeTableLKRecords() Then
-                        If LKFilter.Length >= 3 Then
-                            Task.Run(Function() LoadFilteredItemsAsync()).ConfigureAwait(False)
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim sFilter As String = LKFilter
+                            m_LoadingFilter = sFilter
+                            Task.Run(Function() LoadFilteredItemsAsync(sFilter)).ConfigureAwait(False)
                         End If
                     End If
                     Return Nothing
@@ -103,10 +106,16 @@ Public Class LKHireViewModelCollection
         End Get
     End Property
 
-    Private Async Function LoadFilteredItemsAsync() As Task
-        ' Quotes are doubled so the filter stays inside the literal, and the trailing % matches by
-        ' prefix, e.g. "abc" becomes "ApplicationDate like 'abc%'".
-        Await LoadLookupItemsAsync(String.Concat("ApplicationDate like '", If(LKFilter, "").Replace("'", "''"), "%'"), False)
+    Private Async Function LoadFilteredItemsAsync(sFilter As String) As Task
+        Try
+            ' Quotes are doubled so the filter stays inside the literal, and the trailing % matches by
+            ' prefix, e.g. "abc" becomes "ApplicationDate like 'abc%'".
+            Await LoadLookupItemsAsync(String.Concat("ApplicationDate like '", If(sFilter, "").Replace("'", "''"), "%'"), False)
+        Finally
+            If m_LoadingFilter = sFilter Then m_LoadingFilter = Nothing
+        End Try
+        ' A result for a filter that has since changed is dropped.
+        If sFilter <> LKFilter Then vmLK = Nothing
         RaisePropertyChanged("vmFilteredLK")
 
     End Function
