@@ -7,6 +7,7 @@ Public Class LKIssueEventAttachmentViewModelCollection
   Inherits LKBaseViewModelCollection
 
   Private m_vmLK As ObservableCollection(Of LKIssueEventAttachmentViewModel)
+  Private m_LoadingFilter As String
   Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKIssueEventAttachmentViewModel)
     Get
       Try
@@ -14,13 +15,21 @@ Public Class LKIssueEventAttachmentViewModelCollection
           If Not LoadLargeTableLKRecords() Then
             ' With fewer than three filter characters nothing is fetched, so the list stays
             ' Nothing until the filter grows.
-            If LKFilter.Length >= 3 Then
+            If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+              Dim sFilter As String = LKFilter
+              m_LoadingFilter = sFilter
               ' The load runs in the background and this getter returns Nothing for now; raising
               ' vmFilteredLK afterwards makes bindings read it again once vmLK is filled.
               Task.Run(Async Function()
-                         ' Doubling each single quote keeps the filter text inside the string
-                         ' literal; the trailing % turns it into a prefix match.
-                         Await LoadLookupItemsAsync("IssueEventID like '" & LKFilter.Replace("'", "''") & "%'", False)
+                         Try
+                           ' Doubling each single quote keeps the filter text inside the string
+                           ' literal; the trailing % turns it into a prefix match.
+                           Await LoadLookupItemsAsync("IssueEventID like '" & sFilter.Replace("'", "''") & "%'", False)
+                         Finally
+                           If m_LoadingFilter = sFilter Then m_LoadingFilter = Nothing
+                         End Try
+                         ' A result for a filter that has since changed is dropped.
+                         If sFilter <> LKFilter Then vmLK = Nothing
                          RaisePropertyChanged("vmFilteredLK")
                        End Function).ConfigureAwait(False)
             End If
