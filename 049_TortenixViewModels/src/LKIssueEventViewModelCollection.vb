@@ -18,12 +18,22 @@ Public Class LKIssueEventViewModelCollection
 						' Only starts a server load once the filter has at least three
 						' characters. Quotes are doubled so the filter stays inside the string
 						' literal, and the trailing % matches IssueIDs that start with it.
-						If LKFilter.Length >= 3 Then Task.Run(Async Function()
-						                                      	Await LoadLookupItemsAsync("IssueID like '" & LKFilter.Replace("'", "''") & "%'")
-						                                      	' The getter ran before the load finished, so the
-						                                      	' bound control has to be told to read it again.
-						                                      	RaisePropertyChanged("vmFilteredLK")
-						                                      End Function).ConfigureAwait(False)
+						If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+							Dim sFilter As String = LKFilter
+							m_LoadingFilter = sFilter
+							Task.Run(Async Function()
+								Try
+									Await LoadLookupItemsAsync("IssueID like '" & sFilter.Replace("'", "''") & "%'")
+								Finally
+									If m_LoadingFilter = sFilter Then m_LoadingFilter = Nothing
+								End Try
+								' A result for a filter that has since changed is dropped.
+								If sFilter <> LKFilter Then vmLK = Nothing
+								' The getter ran before the load finished, so the
+								' bound control has to be told to read it again.
+								RaisePropertyChanged("vmFilteredLK")
+							End Function).ConfigureAwait(False)
+						End If
 					End If
 					' Returns Nothing until a load has filled vmLK.
 					Return Nothing
@@ -61,6 +71,7 @@ Public Class LKIssueEventViewModelCollection
 		End Set
 	End Property
 	Private m_vmLK As ObservableCollection(Of LKIssueEventViewModel)
+	Private m_LoadingFilter As String
 
 	Private Sub ListChanged(sender As Object, e As EventArgs)
 
