@@ -29,6 +29,9 @@ Public Class LKSchoolViewModelCollection
                                          Finally
                                              If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
                                          End Try
+                                         ' Schools loaded for a filter that has since changed are
+                                         ' dropped, so the next read loads for the current filter.
+                                         If Filter <> LKFilter Then vmLK = Nothing
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
@@ -74,21 +77,23 @@ Public Class LKSchoolViewModelCollection
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
         Dim proxy = New SchoolProxy
         Dim results = Await proxy.SchoolLookupAsync(Predicate, UseMaster)
+        ' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+        Dim LoadedList As New ObservableCollection(Of LKSchoolViewModel)
         If Not results.Success Then
             ' A failed reply still leaves an empty collection, so the next read does not start
             ' another server request.
-            vmLK = New ObservableCollection(Of LKSchoolViewModel)
+            vmLK = LoadedList
         Else
-            vmLK = New ObservableCollection(Of LKSchoolViewModel)
             For Each itm In results.ModelList
                 Dim newLKItem = New LKSchoolViewModel
                 newLKItem.LKSchoolModel = itm
                 newLKItem.ParentCollection = Me
-                vmLK.Add(newLKItem)
+                LoadedList.Add(newLKItem)
             Next
+            vmLK = LoadedList
         End If
         RaisePropertyChanged("vmFilteredLK")
-        If vmLK.Count > 0 Then SetSelected(-1)
+        If LoadedList.Count > 0 Then SetSelected(-1)
         Return results
     End Function
 
