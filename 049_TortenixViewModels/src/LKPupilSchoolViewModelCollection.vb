@@ -10,6 +10,7 @@ Public Class LKPupilSchoolViewModelCollection
     Inherits LKBaseViewModelCollection
 
     Private m_vmLK As ObservableCollection(Of LKPupilSchoolViewModel)
+    Private m_LoadingFilter As String
 #Region "Properties"
 
     Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKPupilSchoolViewModel)
@@ -22,9 +23,11 @@ Public Class LKPupilSchoolViewModelCollection
                     If LoadLargeTableLKRecords() Then
                         Return Nothing
                     Else
-                        If LKFilter.Length >= 3 Then
+                        ' Reads made while a search for the same filter is running start no other.
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
                             ' The getter does not wait; LoadLKItems raises vmFilteredLK when done
                             ' so bindings read it again.
+                            m_LoadingFilter = LKFilter
                             Task.Run(AddressOf LoadLKItems).ConfigureAwait(False)
                         End If
                     End If
@@ -90,7 +93,15 @@ Public Class LKPupilSchoolViewModelCollection
     Private Async Function LoadLKItems() As Task
         ' Doubling apostrophes keeps the filter inside the quoted literal and matches SchoolIDs
         ' starting with it, e.g. O'B becomes 'O''B%'.
-        Await LoadLookupItemsAsync("SchoolID like '" & LKFilter.Replace("'", "''") & "%'")
+        Dim Filter As String = If(m_LoadingFilter, LKFilter)
+        Try
+            Await LoadLookupItemsAsync("SchoolID like '" & Filter.Replace("'", "''") & "%'")
+        Finally
+            If Filter = m_LoadingFilter Then m_LoadingFilter = Nothing
+        End Try
+        ' Items loaded for a filter that has since changed are dropped, so the next read loads
+        ' for the current filter.
+        If Filter <> LKFilter Then vmLK = Nothing
         RaisePropertyChanged("vmFilteredLK")
     End Function
 
