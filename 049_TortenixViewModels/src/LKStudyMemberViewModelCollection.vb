@@ -9,6 +9,7 @@ Public Class LKStudyMemberViewModelCollection
     Inherits LKBaseViewModelCollection
 
     Private m_vmLK As ObservableCollection(Of LKStudyMemberViewModel)
+    Private m_LoadingFilter As String
 
     Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKStudyMemberViewModel)
         Get
@@ -17,15 +18,21 @@ Public Class LKStudyMemberViewModelCollection
                     If Not LoadLargeTableLKRecords() Then
                         ' With fewer than three letters typed, nothing is requested and the list
                         ' stays empty.
-                        If LKFilter.Length >= 3 Then
+                        ' Reads made while a search for the same filter is running start no other.
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
                             ' The load runs in the background. This read returns Nothing, and the
                             ' list is raised again once the items arrive.
                             Dim RequestedFilter As String = LKFilter
+                            m_LoadingFilter = RequestedFilter
                             Task.Run(Async Function()
                                          ' Single quotes are doubled so the typed text stays
                                          ' inside the LIKE prefix, e.g. O'Br becomes Study like
                                          ' 'O''Br%'.
-                                         Await Me.LoadLookupItemsAsync("Study like '" & RequestedFilter.Replace("'", "''") & "%'", False)
+                                         Try
+                                             Await Me.LoadLookupItemsAsync("Study like '" & RequestedFilter.Replace("'", "''") & "%'", False)
+                                         Finally
+                                             If m_LoadingFilter = RequestedFilter Then m_LoadingFilter = Nothing
+                                         End Try
                                          If RequestedFilter <> Me.LKFilter Then
                                              vmLK = Nothing
                                          End If
