@@ -79,12 +79,15 @@ Public Class LKStudyMemberViewModelCollection
     End Sub
 
     Public Sub SetSelected(ByVal Index As Integer)
+        ' A filter change during a load leaves no list to select from.
+        Dim Items = vmFilteredLK
+        If Items Is Nothing Then Return
         If Index = -1 Then
             ' An index of -1 selects the first shown entry that is not archived, or Nothing if
             ' there is none.
-            CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
+            CurrentLKModel = Items.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
         Else
-            CurrentLKModel = vmFilteredLK(Index)
+            CurrentLKModel = Items(Index)
         End If
     End Sub
 
@@ -103,21 +106,23 @@ Public Class LKStudyMemberViewModelCollection
         Dim LKProxy As New StudyMemberProxy
         Dim LKReplyContext As ServerLKModelListReplyContext(Of LKStudyMemberModel)
         LKReplyContext = Await LKProxy.StudyMemberLookupAsync(Predicate, UseMaster)
+        ' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+        Dim LoadedList As New ObservableCollection(Of LKStudyMemberViewModel)
         ' A failed reply still leaves an empty list, so vmLK is no longer Nothing and later reads
         ' do not query again.
         If Not LKReplyContext.Success Then
-            vmLK = New ObservableCollection(Of LKStudyMemberViewModel)
+            vmLK = LoadedList
         Else
-            vmLK = New ObservableCollection(Of LKStudyMemberViewModel)
             For Each LKModel In LKReplyContext.ModelList
                 Dim vmLKModel As New LKStudyMemberViewModel
                 vmLKModel.LKStudyMemberModel = LKModel
                 vmLKModel.ParentCollection = Me
-                vmLK.Add(vmLKModel)
+                LoadedList.Add(vmLKModel)
             Next
+            vmLK = LoadedList
         End If
         RaisePropertyChanged("vmFilteredLK")
-        If vmLK.Count > 0 Then
+        If LoadedList.Count > 0 Then
             SetSelected(-1)
         End If
         Return LKReplyContext
