@@ -28,7 +28,7 @@ Public Class LKPupilViewModelCollection
                     End If
                     Return Nothing
                 End If
-                Dim FilteredLK As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim FilteredLK As IEnumerable(Of LKPupilViewModel) = GetFilteredLKList()
                 If FilteredLK IsNot Nothing Then
                     'Case Look up has a filter so use it 
                     Return FilteredLK
