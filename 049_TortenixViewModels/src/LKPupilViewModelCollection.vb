@@ -7,6 +7,7 @@ Public Class LKPupilViewModelCollection
     Inherits LKBaseViewModelCollection
 
     Private m_vmLK As ObjectModel.ObservableCollection(Of LKPupilViewModel)
+    Private m_LoadingFilter As String
 
     Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKPupilViewModel)
         Get
@@ -16,12 +17,22 @@ Public Class LKPupilViewModelCollection
                 ' afterwards makes the view read this property again.
                 If vmLK Is Nothing Then
                     If Not LoadLargeTableLKRecords() Then
-                        If LKFilter.Length >= 3 Then
+                        ' Reads made while a search for the same filter is running start no other.
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim Filter As String = LKFilter
+                            m_LoadingFilter = Filter
                             Task.Run(Async Function()
                                          ' Single quotes are doubled so the filter stays one
                                          ' string literal, and the trailing % makes it a prefix
                                          ' match, e.g. O'Ne gives PupilNo like 'O''Ne%'.
-                                         Await LoadLookupItemsAsync("PupilNo like '" & LKFilter.Replace("'", "''") & "%'", False)
+                                         Try
+                                             Await LoadLookupItemsAsync("PupilNo like '" & Filter.Replace("'", "''") & "%'", False)
+                                         Finally
+                                             If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                         End Try
+                                         ' Pupils loaded for a filter that has since changed are
+                                         ' dropped, so the next read loads for the current filter.
+                                         If Filter <> LKFilter Then vmLK = Nothing
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
