@@ -75,11 +75,14 @@ Public Class LKPupilViewModelCollection
     End Sub
 
     Public Sub SetSelected(Index As Integer)
+        ' A filter change during a load leaves no list to select from.
+        Dim Items = vmFilteredLK
+        If Items Is Nothing Then Return
         If Index = -1 Then
             ' Index -1 picks the first shown, non-archived pupil, or Nothing if there is none.
-            CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem = True And Not x.Archive = True).FirstOrDefault
+            CurrentLKModel = Items.Where(Function(x) x.ShowItem = True And Not x.Archive = True).FirstOrDefault
         Else
-            CurrentLKModel = vmFilteredLK(Index)
+            CurrentLKModel = Items(Index)
         End If
     End Sub
 
@@ -100,18 +103,20 @@ Public Class LKPupilViewModelCollection
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
         Dim _proxy As New PupilProxy()
         Dim ModelListReply As ServerLKModelListReplyContext(Of LKPupilModel) = Await _proxy.PupilLookupAsync(Predicate, UseMaster)
+        ' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+        Dim LoadedList As New ObjectModel.ObservableCollection(Of LKPupilViewModel)
         If ModelListReply.Success = False Then
             ' A failed reply still leaves an empty list rather than Nothing, so no further load
             ' starts until the filter changes.
-            vmLK = New ObjectModel.ObservableCollection(Of LKPupilViewModel)
+            vmLK = LoadedList
         Else
-            vmLK = New ObjectModel.ObservableCollection(Of LKPupilViewModel)
             For Each LK As LKPupilModel In ModelListReply.ModelList
-                vmLK.Add(New LKPupilViewModel With {.LKPupilModel = LK, .ParentCollection = Me})
+                LoadedList.Add(New LKPupilViewModel With {.LKPupilModel = LK, .ParentCollection = Me})
             Next
+            vmLK = LoadedList
         End If
         RaisePropertyChanged("vmFilteredLK")
-        If vmLK.Count > 0 Then SetSelected(-1)
+        If LoadedList.Count > 0 Then SetSelected(-1)
         Return ModelListReply
     End Function
 
