@@ -28,9 +28,9 @@ Public Class LKPupilExamViewModelCollection
                     If EnsembleViewModel.IncludeArchive Then
                         ' The prefix match ignores case, so the filter "gr" matches the code
                         ' "GR5".
-                        Return vmLK.Where(Function(x) x.ExamCode.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.ExamCode.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     Else
-                        Return vmLK.Where(Function(x) (x.ExamCode.ToLower.StartsWith(LKFilter.ToLower)) AndAlso (Not x.Archive)).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) (x.ExamCode.ToLower.StartsWith(LKFilter.ToLower)) AndAlso (Not x.Archive)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     End If
                 End If
             Catch ex As Exception
