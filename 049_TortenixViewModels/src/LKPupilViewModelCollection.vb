@@ -42,7 +42,7 @@ Public Class LKPupilViewModelCollection
                 Dim FilteredLK As IEnumerable(Of LKPupilViewModel) = GetFilteredLKList()
                 If FilteredLK IsNot Nothing Then
                     'Case Look up has a filter so use it 
-                    Return FilteredLK
+                    Return FilteredLK.ToList()
                 Else
                     If EnsembleViewModel.IncludeArchive Then
                         Return vmLK.Take(EnsembleViewModel.LookupTakeNo)
