@@ -40,9 +40,9 @@ Public Class LKRelationshipTypeViewModelCollection
                         ' This is a case-insensitive prefix match of RelationshipTypeDsc against
                         ' LKFilter. For example, a filter of "gr" keeps "Grandparent" but not
                         ' "Step Grandparent".
-                        Return vmLK.Where(Function(x) x.RelationshipTypeDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.RelationshipTypeDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     Else
-                        Return vmLK.Where(Function(x) x.RelationshipTypeDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.RelationshipTypeDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo).ToList()
 
                     End If
                 End If
