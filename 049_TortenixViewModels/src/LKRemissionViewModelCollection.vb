@@ -37,11 +37,11 @@ Public Class LKRemissionViewModelCollection
 
                     If EnsembleViewModel.IncludeArchive Then ' If Archive is included put everything in the return list
 
-                        Return vmLK.Where(Function(x) x.RemissionDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.RemissionDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
 
                     Else
 
-                        Return vmLK.Where(Function(x) x.RemissionDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.RemissionDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo).ToList()
 
                     End If
 
