@@ -40,9 +40,9 @@ Public Class LKRepairerViewModelCollection
                 Else
                     If IncludeArchive Then
                         ' Both sides are lowercased, so the prefix match ignores case.
-                        Return vmLK.Where(Function(x) x.ContactName.ToLower.StartsWith(LKFilter.ToLower)).Take(LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.ContactName.ToLower.StartsWith(LKFilter.ToLower)).Take(LookupTakeNo).ToList()
                     Else
-                        Return vmLK.Where(Function(x) x.ContactName.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.ContactName.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(LookupTakeNo).ToList()
                     End If
                 End If
             Catch ex As Exception
