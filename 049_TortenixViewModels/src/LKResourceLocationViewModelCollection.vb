@@ -29,9 +29,9 @@ Public Class LKResourceLocationViewModelCollection
                     Return Filtered.Where(Function(x) Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
                 Else
                     If (EnsembleViewModel.IncludeArchive = True) Then
-                        Return vmLK.Where(Function(x) x.ResourceLocationDsc.ToLower().StartsWith(LKFilter.ToLower())).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.ResourceLocationDsc.ToLower().StartsWith(LKFilter.ToLower())).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     End If
-                    Return vmLK.Where(Function(x) x.ResourceLocationDsc.ToLower().StartsWith(LKFilter.ToLower()) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
+                    Return vmLK.Where(Function(x) x.ResourceLocationDsc.ToLower().StartsWith(LKFilter.ToLower()) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo).ToList()
                 End If
 
             Catch ex As Exception
