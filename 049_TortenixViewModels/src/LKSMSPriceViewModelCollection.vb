@@ -24,9 +24,9 @@ Public Class LKSMSPriceViewModelCollection
           End If
         Else
           If EnsembleViewModel.IncludeArchive Then
-            Return vmLK.Where(Function(x) x.SMSPriceDsc.ToLower.StartsWith(Me.LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+            Return vmLK.Where(Function(x) x.SMSPriceDsc.ToLower.StartsWith(Me.LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
           Else
-            Return vmLK.Where(Function(x) x.SMSPriceDsc.ToLower.StartsWith(Me.LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
+            Return vmLK.Where(Function(x) x.SMSPriceDsc.ToLower.StartsWith(Me.LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo).ToList()
           End If
         End If
       Catch ex As Exception
