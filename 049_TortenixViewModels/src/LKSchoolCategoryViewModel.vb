@@ -32,11 +32,11 @@ Public Class LKSchoolCategoryViewModelCollection
                     If ViewModels.EnsembleViewModel.IncludeArchive Then
                         Return vmLK _
                             .Where(Function(x) x.SchoolCategoryDsc.ToLower.StartsWith(LKFilter.ToLower)) _
-                            .Take(ViewModels.EnsembleViewModel.LookupTakeNo)
+                            .Take(ViewModels.EnsembleViewModel.LookupTakeNo).ToList()
                     Else
                         Return vmLK _
                             .Where(Function(x) (x.SchoolCategoryDsc.ToLower.StartsWith(LKFilter.ToLower)) AndAlso (x.Archive = False)) _
-                            .Take(ViewModels.EnsembleViewModel.LookupTakeNo)
+                            .Take(ViewModels.EnsembleViewModel.LookupTakeNo).ToList()
                     End If
                 End If
             Catch ex As Exception
