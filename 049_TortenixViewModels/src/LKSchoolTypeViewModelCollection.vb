@@ -39,9 +39,9 @@ Public Class LKSchoolTypeViewModelCollection
                     If EnsembleViewModel.IncludeArchive Then
                         ' The prefix match ignores case because both sides are lowered, so "mu"
                         ' matches "Music School".
-                        Return vmLK.Where(Function(x) x.SchoolTypeDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.SchoolTypeDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     Else
-                        Return vmLK.Where(Function(x) x.SchoolTypeDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.SchoolTypeDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     End If
                 End If
             Catch ex As Exception
