@@ -41,7 +41,7 @@ Public Class LKSchoolViewModelCollection
                 End If
                 Dim FilteredResults As IEnumerable(Of LKSchoolViewModel) = TryCast(GetFilteredLKList(), IEnumerable(Of LKSchoolViewModel))
 
-                If FilteredResults IsNot Nothing Then Return FilteredResults
+                If FilteredResults IsNot Nothing Then Return FilteredResults.ToList()
                 If EnsembleViewModel.IncludeArchive Then
                     Return vmLK.Take(EnsembleViewModel.LookupTakeNo)
                 Else
