@@ -22,15 +22,15 @@ Public Class LKStudyViewModelCollection
                 Dim FilteredModelList As IEnumerable(Of LKStudyViewModel) = GetFilteredLKList()
                 If FilteredModelList IsNot Nothing Then
                     If EnsembleViewModel.IncludeArchive Then
-                        Return FilteredModelList.Take(EnsembleViewModel.LookupTakeNo)
+                        Return FilteredModelList.Take(EnsembleViewModel.LookupTakeNo).ToList()
                     Else
-                        Return FilteredModelList.Where(Function(x) x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
+                        Return FilteredModelList.Where(Function(x) x.Archive = False).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     End If
 
                 Else
 
-                    If EnsembleViewModel.IncludeArchive Then Return vmLK.Where(Function(x) x.StudyDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
-                    Return vmLK.Where(Function(x) x.StudyDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
+                    If EnsembleViewModel.IncludeArchive Then Return vmLK.Where(Function(x) x.StudyDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
+                    Return vmLK.Where(Function(x) x.StudyDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo).ToList()
                 End If
             Catch ex As Exception
                 ' Any error while filtering gives Nothing to the binding instead of throwing.
