@@ -45,12 +45,12 @@ Public Class LKTaskResultViewModelCollection
             Return (From LK In vmLK
                     Where LK.TaskResultDsc.ToLower.StartsWith(LKFilter.ToLower)
                     Take EnsembleViewModel.LookupTakeNo
-                    )
+                    ).ToList()
           Else
             Return (From LK In vmLK
                     Where LK.TaskResultDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso LK.Archive = False
                     Take EnsembleViewModel.LookupTakeNo
-           )
+           ).ToList()
 
 
           End If
