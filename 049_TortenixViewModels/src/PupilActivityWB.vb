@@ -1312,7 +1312,8 @@ Public Class PupilActivityWB
                             ValidatePupil.MedicalNotes = PupilRecord.MedicalNotes
                             ValidatePupil.ContactModel = Nothing
                             ValidatePupil.Contact1ID = PupilRecord.ParentID
-                            ValidatePupil.Contact1RelationshipType = PupilRecord.RelationshipType
+                            ' A row with no relationship leaves the relationship type unset.
+                            If PupilRecord.RelationshipType <> Guid.Empty Then ValidatePupil.Contact1RelationshipType = PupilRecord.RelationshipType
 
                             Reply = Await PupilProxy.UpdatePupilAsync(ValidatePupil, False)
                             If Not Reply.Success Then
