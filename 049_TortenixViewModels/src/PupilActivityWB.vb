@@ -1005,8 +1005,7 @@ Public Class PupilActivityWB
                     If Pack IsNot Nothing Then
                         Me.Package = Pack.Package
                         ' A package found here must already carry an invoice ID. Packages created
-                        ' in memory always get one below. For a server package without one, .Value
-                        ' throws and the row fails through the catch for Pupil Invoice.
+                        ' in memory always get one below.
                         Me.InvoiceTransID = Pack.InvoiceTransID.Value
                     Else
                         Dim PackDatProxy As New PackageProxy
@@ -1017,7 +1016,7 @@ Public Class PupilActivityWB
                         End If
                         If PackReply.ModelList.Count > 0 Then
                             Me.Package = PackReply.ModelList(0).Package
-                            Me.InvoiceTransID = PackReply.ModelList(0).InvoiceTransID.Value
+                            Me.InvoiceTransID = PackReply.ModelList(0).InvoiceTransID.GetValueOrDefault
                         End If
                     End If
                     If Me.Package = Nothing Then
@@ -1040,7 +1039,10 @@ Public Class PupilActivityWB
                     ' start of the academic year, not the pupil's FromDate.
                     If Me.InvoiceTransID = Nothing Then
                         Me.InvoiceTransID = Guid.NewGuid
-                        Pack.InvoiceTransID = Me.InvoiceTransID
+                        ' A package found on the server is not queued, so a header made for one
+                        ' that has none is not written onto it: each row for that pupil gets an
+                        ' invoice of its own.
+                        If Pack IsNot Nothing Then Pack.InvoiceTransID = Me.InvoiceTransID
                         NewInv = New ImportInvoice
                         NewInv.TransID = Me.InvoiceTransID
                         NewInv.InvoiceHeading = "Annual Fees"
