@@ -410,7 +410,7 @@ Partial Public Class PackageViewModel : Inherits ListModifyItemBaseViewModel
     Public ReadOnly Property Debtor_Individual As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
-            Return Debtor_DebtorLK?.Individual
+            Return If(Debtor_DebtorLK?.Individual, False)
         End Get
     End Property
 
@@ -442,7 +442,7 @@ Partial Public Class PackageViewModel : Inherits ListModifyItemBaseViewModel
     Public ReadOnly Property Debtor_ContactCategory As Integer
         Get
             If Bootstrapper.isDesignMode Then Return 1
-            Return Debtor_DebtorLK?.ContactCategory
+            Return If(Debtor_DebtorLK?.ContactCategory, 0)
         End Get
     End Property
 

@@ -167,7 +167,7 @@ Partial Public Class PackageViewModel
             If Bootstrapper.isDesignMode Then
                 Return CType(1, Global.System.Int32)
             Else
-                Return PupilID_PupilLK?.SchoolYearOffset
+                Return If(PupilID_PupilLK?.SchoolYearOffset, 0)
             End If
         End Get
     End Property
@@ -323,7 +323,7 @@ Partial Public Class PackageViewModel
             If Bootstrapper.isDesignMode Then
                 Return CType(False, Global.System.Boolean)
             Else
-                Return PupilID_PupilLK?.YoungCarer
+                Return If(PupilID_PupilLK?.YoungCarer, False)
             End If
         End Get
     End Property
@@ -619,7 +619,7 @@ Partial Public Class PackageViewModel
             If Bootstrapper.isDesignMode Then
                 Return CType(False, Global.System.Boolean)
             Else
-                Return PupilID_PupilLK?.Contact1ShareInfoAllowed
+                Return If(PupilID_PupilLK?.Contact1ShareInfoAllowed, False)
             End If
         End Get
     End Property
@@ -656,7 +656,7 @@ Partial Public Class PackageViewModel
             If Bootstrapper.isDesignMode Then
                 Return CType(False, Global.System.Boolean)
             Else
-                Return PupilID_PupilLK?.Contact2ShareInfoAllowed
+                Return If(PupilID_PupilLK?.Contact2ShareInfoAllowed, False)
             End If
         End Get
     End Property
