@@ -385,7 +385,7 @@ Partial Public Class PupilExamViewModel
 
             Else
 
-                Return PupilID_PupilLK?.Archive
+                Return (PupilID_PupilLK?.Archive).GetValueOrDefault()
 
             End If
 
