@@ -56,6 +56,7 @@ Partial Public Class PackageViewModel
                 ' The cached lookup is reused only while its ID still equals AcademicYear. If
                 ' AcademicYear is changed by another route, the next read searches the list again.
                 If m_AcademicYear_AcademicYearLK Is Nothing OrElse m_AcademicYear_AcademicYearLK.ID <> AcademicYear Then
+                    m_AcademicYear_AcademicYearLK = Nothing
                     If Me.ParentCollection IsNot Nothing Then
                         ' The first item whose ID matches is taken. Later items with the same ID
                         ' are never reached.

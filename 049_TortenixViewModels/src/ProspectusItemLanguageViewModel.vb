@@ -1255,6 +1255,7 @@ Public Class ProspectusItemLanguageViewModel
             ' As for ProspectusItem, the cache is kept while its ID equals Language and is
             ' rescanned only after the key changes.
             If m_Language_LanguageLK Is Nothing OrElse m_Language_LanguageLK.ID <> Me.Language Then
+                m_Language_LanguageLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each item In ParentCollection.LanguageLK
                         If item.ID = Me.Language Then

@@ -341,6 +341,7 @@ Partial Public Class ProspectusVenueViewModel
             ' The cached entry is reused while its ID still equals Prospectus. Otherwise the list
             ' is searched in order and the first entry with a matching ID is cached.
             If m_Prospectus_ProspectusLK Is Nothing OrElse m_Prospectus_ProspectusLK.ID <> Prospectus Then
+                m_Prospectus_ProspectusLK = Nothing
                 ' An item in a collection searches the list owned by that collection, so every row
                 ' shares one lookup list. A standalone item searches its own list.
                 If ParentCollection IsNot Nothing Then

@@ -728,6 +728,8 @@ Partial Public Class PupilExamViewModel
                 ' Get the Entity from the internal List of Items...
                 If m_TeacherID_TeacherLK Is Nothing OrElse m_TeacherID_TeacherLK.ID <> TeacherID Then
 
+                    m_TeacherID_TeacherLK = Nothing
+
                     If ParentCollection IsNot Nothing Then
 
                         For Each o As LKTeacherViewModel In ParentCollection.TeacherLK
