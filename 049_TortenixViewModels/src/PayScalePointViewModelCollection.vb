@@ -78,8 +78,7 @@ Public Class PayScalePointViewModelCollection
     End Function
 
     Public Overrides Sub RefreshModifiedItem(ByVal ID As System.Guid)
-        ' ID must belong to an item in vmList.
-        vmList.Where(Function(List) List.ID = ID).FirstOrDefault.RaisePropertyChanged()
+        vmList.Where(Function(List) List.ID = ID).FirstOrDefault?.RaisePropertyChanged()
     End Sub
 
     Public Sub IncrementUpdateStages()

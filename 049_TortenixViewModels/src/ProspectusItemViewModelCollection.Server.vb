@@ -114,7 +114,7 @@ Partial Public Class ProspectusItemViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim objModel As ProspectusItemViewModel = (From Item In vmList Where Item.ID = ID).FirstOrDefault
-        objModel.RaisePropertyChanged()
+        If objModel IsNot Nothing Then objModel.RaisePropertyChanged()
     End Sub
 
     Public Sub IncrementUpdateStages()

@@ -80,11 +80,9 @@ Public Class ProspectusVenueViewModelCollection
     End Function
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        ' The ID must be in vmList. Otherwise FirstOrDefault gives Nothing and the next line
-        ' throws.
         Dim vm = (From List In vmList Where List.ID = ID).FirstOrDefault()
         ' An empty property name tells bindings that every property changed.
-        vm.RaisePropertyChanged("")
+        If vm IsNot Nothing Then vm.RaisePropertyChanged("")
     End Sub
 
 #End Region

@@ -78,9 +78,8 @@ Public Class PupilExamViewModelCollection
     End Function
 
     Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
-        ' ID must match an item already in vmList.
         Dim vm As PupilExamViewModel = (From List In vmList Where List.ID = ID).FirstOrDefault
-        vm.RaisePropertyChanged("")
+        If vm IsNot Nothing Then vm.RaisePropertyChanged("")
     End Sub
 
     ''' <summary>
