@@ -353,11 +353,11 @@ Public Class PackageViewModelCollection
     Dim PackageToDeleteList As New List(Of Guid)
 
     ' An item is picked up while its model is added, modified or deleted. If its lookup view
-    ' model has ModifyProperties set it goes to the sync list, even when it is also deleted;
-    ' only the remaining deleted items go to the delete list.
+    ' model has ModifyProperties set it goes to the sync list unless it is deleted; deleted
+    ' items go to the delete list.
     For Each Package As PackageViewModel In vmList.Where(Function(x) (Not x.ItemModelBase Is Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted))
 
-      If Not Package.LKPackageViewModel Is Nothing AndAlso Package.LKPackageViewModel.ModifyProperties Then
+      If Not Package.LKPackageViewModel Is Nothing AndAlso Package.LKPackageViewModel.ModifyProperties AndAlso Not Package.ItemModelBase.IsDeleted Then
         Dim NewPackageItem As New syncPackageModel
         With NewPackageItem
           .Package = Package.Package

@@ -284,10 +284,9 @@ Public Class ProspectusItemLanguageViewModelCollection
 		Dim DeleteList As New List(Of Guid)
 
 		For Each item In vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
-			' An item whose lookup row has ModifyProperties set goes to the sync list even if it
-			' is also marked deleted; only the other deleted items go to the delete list, so no
-			' item is in both.
-			If item.LKProspectusItemLanguageViewModel IsNot Nothing AndAlso item.LKProspectusItemLanguageViewModel.ModifyProperties = True Then
+			' An item whose lookup row has ModifyProperties set goes to the sync list unless it is
+			' marked deleted; deleted items go to the delete list, so no item is in both.
+			If item.LKProspectusItemLanguageViewModel IsNot Nothing AndAlso item.LKProspectusItemLanguageViewModel.ModifyProperties = True AndAlso Not item.ItemModelBase.IsDeleted Then
 
 				Dim SyncProspectusItemLanguageModel As New syncProspectusItemLanguageModel
 				With SyncProspectusItemLanguageModel

@@ -235,10 +235,10 @@ Public Class ProspectusVenueViewModelCollection
         Dim DeleteProspectusVenueIDs As New List(Of Guid)
 
         For Each ProspectusVenueViewModel In vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted())
-            ' Because of the ElseIf, an item that qualifies for sync is never put in the delete
-            ' list, even if it is deleted. Added or modified items that do not qualify go to
-            ' neither list and are sent only by the full update below.
-            If ProspectusVenueViewModel.LKProspectusVenueViewModel IsNot Nothing AndAlso ProspectusVenueViewModel.LKProspectusVenueViewModel.ModifyProperties = True Then
+            ' A deleted item goes to the delete list, never to sync. Added or modified items
+            ' that do not qualify for sync go to neither list and are sent only by the full
+            ' update below.
+            If ProspectusVenueViewModel.LKProspectusVenueViewModel IsNot Nothing AndAlso ProspectusVenueViewModel.LKProspectusVenueViewModel.ModifyProperties = True AndAlso Not ProspectusVenueViewModel.ItemModelBase.IsDeleted() Then
 
                 Dim SyncProspectusVenueModel = New Models.syncProspectusVenueModel With
                                                          {.ProspectusVenue = ProspectusVenueViewModel.ProspectusVenue,

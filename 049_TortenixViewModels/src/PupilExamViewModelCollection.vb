@@ -262,11 +262,11 @@ Public Class PupilExamViewModelCollection
         Dim syncList = New List(Of syncPupilExamModel)
         Dim deleteList = New List(Of Guid)
 
-        ' An item whose lookup view model has ModifyProperties goes to the sync list even if
-        ' it is also deleted. Only the remaining deleted items go to the delete list.
+        ' An item whose lookup view model has ModifyProperties goes to the sync list unless it
+        ' is deleted. Deleted items go to the delete list.
         For Each ViewModel As PupilExamViewModel In vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
 
-            If ViewModel.LKPupilExamViewModel IsNot Nothing AndAlso ViewModel.LKPupilExamViewModel.ModifyProperties Then
+            If ViewModel.LKPupilExamViewModel IsNot Nothing AndAlso ViewModel.LKPupilExamViewModel.ModifyProperties AndAlso Not ViewModel.ItemModelBase.IsDeleted Then
                 Dim syncModel As New syncPupilExamModel
                 With syncModel
                     .PupilExam = ViewModel.PupilExam
