@@ -340,7 +340,7 @@ Public MustInherit Class ReportBaseViewModel
                         End If
                     End If
                 Catch ex As Exception
-                    BaseViewModel.DisplayErrorMessage("Report operation terminated with the following error: " & InsightFunctions.GetCompleteErrorText(ex), "Reading Data")
+                    BaseViewModel.DisplayErrorMessage("Reading Data", "Report operation terminated with the following error: " & InsightFunctions.GetCompleteErrorText(ex))
                     ReportDefinition.ErrorStatus = True
                     InsightViewModel.ProgressStage = ""
                 End Try
