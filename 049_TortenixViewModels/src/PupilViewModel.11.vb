@@ -24,6 +24,7 @@ Partial Public Class PupilViewModel
           ' The cached item is reused while its ID equals Contact2RelationshipType. The lookup
           ' list is scanned only when the cache is empty or out of date.
           If m_Contact2RelationshipType_RelationshipTypeLK Is Nothing OrElse m_Contact2RelationshipType_RelationshipTypeLK.ID <> Me.Contact2RelationshipType Then
+            m_Contact2RelationshipType_RelationshipTypeLK = Nothing
             For Each LK As LKRelationshipTypeViewModel In Me.RelationshipTypeLK
               If LK.ID = Me.Contact2RelationshipType Then
                 m_Contact2RelationshipType_RelationshipTypeLK = LK
@@ -75,6 +76,7 @@ Partial Public Class PupilViewModel
           ' This follows the same caching rule as the relationship type. The list is scanned
           ' only when the cache is empty or its ID differs from EthnicGroup.
           If m_EthnicGroup_EthnicGroupLK Is Nothing OrElse m_EthnicGroup_EthnicGroupLK.ID <> Me.EthnicGroup Then
+            m_EthnicGroup_EthnicGroupLK = Nothing
             For Each LK As LKEthnicGroupViewModel In Me.EthnicGroupLK
               If LK.ID = Me.EthnicGroup Then
                 m_EthnicGroup_EthnicGroupLK = LK
@@ -654,6 +656,7 @@ Partial Public Class PupilViewModel
           ' The cached match is reused while its code equals the stored one. The list is scanned
           ' only when the cache is empty or out of date.
           If m_NationalityCode_NationalityCodeLK Is Nothing OrElse m_NationalityCode_NationalityCodeLK.NationalityCode <> Me.NationalityCode Then
+            m_NationalityCode_NationalityCodeLK = Nothing
             For Each LK As Zendevio.Models.Culture.Nationality In Me.AvailableNationalityCodeLK
               If LK.NationalityCode = Me.NationalityCode Then
                 m_NationalityCode_NationalityCodeLK = LK

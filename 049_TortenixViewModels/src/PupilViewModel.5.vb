@@ -233,6 +233,7 @@ Partial Public Class PupilViewModel
                 ' The cached entry is kept while its ID matches Disability1. Once Disability1
                 ' changes, the list is searched again.
                 If m_Disability1_DisabilityLK Is Nothing OrElse m_Disability1_DisabilityLK.ID <> Disability1 Then
+                    m_Disability1_DisabilityLK = Nothing
                     ' Searches the full list, archived entries included, so a pupil still
                     ' shows a disability that has since been archived.
                     For Each lk As LKDisabilityViewModel In DisabilityLK
@@ -477,6 +478,7 @@ Partial Public Class PupilViewModel
                     Return Nothing
                 End If
                 If m_Disability2_DisabilityLK Is Nothing OrElse m_Disability2_DisabilityLK.ID <> Disability2 Then
+                    m_Disability2_DisabilityLK = Nothing
                     For Each lk As LKDisabilityViewModel In DisabilityLK
                         If lk.ID = Disability2 Then
                             m_Disability2_DisabilityLK = lk
@@ -704,6 +706,7 @@ Partial Public Class PupilViewModel
                 End If
                 ' The cache is refreshed only when its ID no longer matches Disability3.
                 If m_Disability3_DisabilityLK Is Nothing OrElse m_Disability3_DisabilityLK.ID <> Disability3 Then
+                    m_Disability3_DisabilityLK = Nothing
                     For Each lk As LKDisabilityViewModel In DisabilityLK
                         If lk.ID = Disability3 Then
                             m_Disability3_DisabilityLK = lk

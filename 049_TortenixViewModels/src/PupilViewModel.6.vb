@@ -95,9 +95,10 @@ Partial Public Class PupilViewModel
                     ' scanned only when nothing is cached or the cached entry's ID differs from
                     ' Disability4. Otherwise the cached entry is returned without a scan.
                     If DisabilityLK Is Nothing = False AndAlso (m_Disability4_DisabilityLK Is Nothing OrElse (Me.m_Disability4_DisabilityLK.ID <> Disability4)) Then
+                        m_Disability4_DisabilityLK = Nothing
                         For Each v In DisabilityLK
                             ' The first entry with a matching ID wins. If none matches, the field
-                            ' keeps whatever it held before.
+                            ' is left empty.
                             If v.ID = Disability4 Then
                                 m_Disability4_DisabilityLK = v
                                 Exit For
@@ -287,6 +288,7 @@ Partial Public Class PupilViewModel
                     ' The list is rescanned only when nothing is cached or the cached ID differs
                     ' from Disability5.
                     If DisabilityLK Is Nothing = False AndAlso (m_Disability5_DisabilityLK Is Nothing OrElse (Me.m_Disability5_DisabilityLK.ID <> Disability5)) Then
+                        m_Disability5_DisabilityLK = Nothing
                         For Each v In DisabilityLK
                             If v.ID = Disability5 Then
                                 m_Disability5_DisabilityLK = v
@@ -459,6 +461,7 @@ Partial Public Class PupilViewModel
                     ' The list is rescanned only when nothing is cached or the cached ID differs
                     ' from Disability6.
                     If DisabilityLK Is Nothing = False AndAlso (m_Disability6_DisabilityLK Is Nothing OrElse (Me.m_Disability6_DisabilityLK.ID <> Disability6)) Then
+                        m_Disability6_DisabilityLK = Nothing
                         For Each v In DisabilityLK
                             If v.ID = Disability6 Then
                                 m_Disability6_DisabilityLK = v
@@ -631,6 +634,7 @@ Partial Public Class PupilViewModel
                     ' The list is rescanned only when nothing is cached or the cached ID differs
                     ' from Disability7.
                     If DisabilityLK Is Nothing = False AndAlso (m_Disability7_DisabilityLK Is Nothing OrElse (Me.m_Disability7_DisabilityLK.ID <> Disability7)) Then
+                        m_Disability7_DisabilityLK = Nothing
                         For Each v In DisabilityLK
                             If v.ID = Disability7 Then
                                 m_Disability7_DisabilityLK = v
