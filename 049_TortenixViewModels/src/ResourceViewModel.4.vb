@@ -478,6 +478,7 @@ Partial Public Class ResourceViewModel
                     ' The cache is refreshed the same way as for the group: only when empty or
                     ' pointing at a different ID.
                     If m_ResourceType_ResourceTypeLK Is Nothing OrElse m_ResourceType_ResourceTypeLK.ID <> ResourceType Then
+                        m_ResourceType_ResourceTypeLK = Nothing
                         For Each item As LKResourceTypeViewModel In ResourceTypeLK
                             If item.ID = ResourceType Then
                                 m_ResourceType_ResourceTypeLK = item
@@ -647,6 +648,7 @@ Partial Public Class ResourceViewModel
                     ' The cache is refreshed only when empty or pointing at a different location
                     ' ID.
                     If m_ResourceLocation_ResourceLocationLK Is Nothing OrElse m_ResourceLocation_ResourceLocationLK.ID <> ResourceLocation Then
+                        m_ResourceLocation_ResourceLocationLK = Nothing
                         For Each item As LKResourceLocationViewModel In ResourceLocationLK
                             If item.ID = ResourceLocation Then
                                 m_ResourceLocation_ResourceLocationLK = item

@@ -58,6 +58,7 @@ Partial Public Class ResourceViewModel
         ' The cached category is reused until its ID no longer matches the selected group's
         ' ResourceCategory, so the lookup list is scanned again only after the group changes.
         If m_ResourceCategory_ResourceCategoryLK Is Nothing OrElse m_ResourceCategory_ResourceCategoryLK.ID <> ResourceGroup_ResourceGroupLK.ResourceCategory Then
+          m_ResourceCategory_ResourceCategoryLK = Nothing
           For Each category As LKResourceCategoryViewModel In ResourceCategoryLK
             If category.ID = ResourceGroup_ResourceGroupLK.ResourceCategory Then
               m_ResourceCategory_ResourceCategoryLK = category
