@@ -28,6 +28,7 @@ Partial Public Class ServiceTypeViewModel
             ' The list is searched only when nothing is cached or the cached entry belongs to a
             ' different key. Repeated reads for the same key reuse the cached entry.
             If ReferenceEquals(m_Department_DepartmentLK, Nothing) OrElse m_Department_DepartmentLK.ID <> Department Then
+                m_Department_DepartmentLK = Nothing
                 ' This is a linear search, and the first entry with a matching ID wins, so
                 ' duplicate IDs in the list resolve to the earliest one.
                 For Each m As LKDepartmentViewModel In DepartmentLK
@@ -150,6 +151,7 @@ Partial Public Class ServiceTypeViewModel
             If EmailTemplateApplicationSuccess Is Nothing Then Return Nothing
             If EmailTemplateLK Is Nothing Then Return Nothing
             If ReferenceEquals(m_EmailTemplateApplicationSuccess_EmailTemplateLK, Nothing) OrElse m_EmailTemplateApplicationSuccess_EmailTemplateLK.ID <> EmailTemplateApplicationSuccess Then
+                m_EmailTemplateApplicationSuccess_EmailTemplateLK = Nothing
                 For Each m As LKEmailTemplateViewModel In EmailTemplateLK
                     If m.ID = EmailTemplateApplicationSuccess Then
                         m_EmailTemplateApplicationSuccess_EmailTemplateLK = m
@@ -325,6 +327,7 @@ Partial Public Class ServiceTypeViewModel
             If EmailTemplateWelcomeMessage Is Nothing Then Return Nothing
             If EmailTemplateLK Is Nothing Then Return Nothing
             If ReferenceEquals(m_EmailTemplateWelcomeMessage_EmailTemplateLK, Nothing) OrElse m_EmailTemplateWelcomeMessage_EmailTemplateLK.ID <> EmailTemplateWelcomeMessage Then
+                m_EmailTemplateWelcomeMessage_EmailTemplateLK = Nothing
                 For Each m As LKEmailTemplateViewModel In EmailTemplateLK
                     If m.ID = EmailTemplateWelcomeMessage Then
                         m_EmailTemplateWelcomeMessage_EmailTemplateLK = m
@@ -489,6 +492,7 @@ Partial Public Class ServiceTypeViewModel
             If EmailTemplateWithdrawalProcessed Is Nothing Then Return Nothing
             If EmailTemplateLK Is Nothing Then Return Nothing
             If ReferenceEquals(m_EmailTemplateWithdrawalProcessed_EmailTemplateLK, Nothing) OrElse m_EmailTemplateWithdrawalProcessed_EmailTemplateLK.ID <> EmailTemplateWithdrawalProcessed Then
+                m_EmailTemplateWithdrawalProcessed_EmailTemplateLK = Nothing
                 For Each m As LKEmailTemplateViewModel In EmailTemplateLK
                     If m.ID = EmailTemplateWithdrawalProcessed Then
                         m_EmailTemplateWithdrawalProcessed_EmailTemplateLK = m

@@ -192,8 +192,9 @@ Partial Public Class ServiceTypeViewModel
 
             ' The cached entry is reused only while its ID still equals the stored template ID.
             ' Once the ID differs, EmailTemplateLK is searched again. If nothing matches, the
-            ' field keeps whatever it already held.
+            ' field is left empty and Nothing is returned.
             If m_EmailTemplateApplicationAccepted_EmailTemplateLK Is Nothing OrElse m_EmailTemplateApplicationAccepted_EmailTemplateLK.ID <> EmailTemplateApplicationAccepted Then
+                m_EmailTemplateApplicationAccepted_EmailTemplateLK = Nothing
                 For Each LK As LKEmailTemplateViewModel In EmailTemplateLK
                     If LK.ID = EmailTemplateApplicationAccepted Then
                         m_EmailTemplateApplicationAccepted_EmailTemplateLK = LK
@@ -438,6 +439,7 @@ Partial Public Class ServiceTypeViewModel
             End If
 
             If m_EmailTemplateApplicationForApprovalSucesss_EmailTemplateLK Is Nothing OrElse m_EmailTemplateApplicationForApprovalSucesss_EmailTemplateLK.ID <> EmailTemplateApplicationForApprovalSucesss Then
+                m_EmailTemplateApplicationForApprovalSucesss_EmailTemplateLK = Nothing
                 For Each LK As LKEmailTemplateViewModel In EmailTemplateLK
                     If LK.ID = EmailTemplateApplicationForApprovalSucesss Then
                         m_EmailTemplateApplicationForApprovalSucesss_EmailTemplateLK = LK
@@ -663,6 +665,7 @@ Partial Public Class ServiceTypeViewModel
             End If
 
             If m_EmailTemplateApplicationRejected_EmailTemplateLK Is Nothing OrElse m_EmailTemplateApplicationRejected_EmailTemplateLK.ID <> EmailTemplateApplicationRejected Then
+                m_EmailTemplateApplicationRejected_EmailTemplateLK = Nothing
                 For Each LK As LKEmailTemplateViewModel In EmailTemplateLK
                     If LK.ID = EmailTemplateApplicationRejected Then
                         m_EmailTemplateApplicationRejected_EmailTemplateLK = LK

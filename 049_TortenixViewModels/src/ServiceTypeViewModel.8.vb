@@ -364,6 +364,7 @@ Partial Public Class ServiceTypeViewModel
             If EmailTemplateWaitingListInvitation.HasValue AndAlso EmailTemplateLK IsNot Nothing Then
                 ' The scan runs only when the cached item no longer matches the key.
                 If (m_EmailTemplateWaitingListInvitation_EmailTemplateLK Is Nothing) OrElse (m_EmailTemplateWaitingListInvitation_EmailTemplateLK.ID <> EmailTemplateWaitingListInvitation) Then
+                    m_EmailTemplateWaitingListInvitation_EmailTemplateLK = Nothing
                     For Each l In EmailTemplateLK
                         If l.ID = EmailTemplateWaitingListInvitation Then
                             m_EmailTemplateWaitingListInvitation_EmailTemplateLK = l
@@ -554,6 +555,7 @@ Partial Public Class ServiceTypeViewModel
             If EmailTemplateStudyOffer.HasValue AndAlso EmailTemplateLK IsNot Nothing Then
                 ' The scan runs only when the cached item no longer matches the key.
                 If (m_EmailTemplateStudyOffer_EmailTemplateLK Is Nothing) OrElse (m_EmailTemplateStudyOffer_EmailTemplateLK.ID <> EmailTemplateStudyOffer) Then
+                    m_EmailTemplateStudyOffer_EmailTemplateLK = Nothing
                     For Each l In EmailTemplateLK
                         If l.ID = EmailTemplateStudyOffer Then
                             m_EmailTemplateStudyOffer_EmailTemplateLK = l
