@@ -114,6 +114,7 @@ Partial Public Class SchoolViewModel
       If AreaLK Is Nothing Then Return Nothing
       If m_Area_AreaLK Is Nothing OrElse
         m_Area_AreaLK.ID <> Area Then
+        m_Area_AreaLK = Nothing
         ' This is a linear scan. If AreaLK holds duplicate IDs, the first match wins because of
         ' Exit For.
         For Each x In AreaLK
@@ -239,6 +240,7 @@ Partial Public Class SchoolViewModel
     Get
       If SchoolTypeLK Is Nothing Then Return Nothing
       If m_SchoolType_SchoolTypeLK Is Nothing OrElse m_SchoolType_SchoolTypeLK.ID <> SchoolType Then
+        m_SchoolType_SchoolTypeLK = Nothing
         For Each x In SchoolTypeLK
           If x.ID = SchoolType Then
             m_SchoolType_SchoolTypeLK = x
@@ -371,6 +373,7 @@ Partial Public Class SchoolViewModel
       If LocalAuthorityLK Is Nothing Then Return Nothing
       If m_LocalAuthority_LocalAuthorityLK Is Nothing OrElse
         m_LocalAuthority_LocalAuthorityLK.ID <> LocalAuthority Then
+        m_LocalAuthority_LocalAuthorityLK = Nothing
         For Each x In LocalAuthorityLK
           If x.ID = LocalAuthority Then
             m_LocalAuthority_LocalAuthorityLK = x
@@ -524,6 +527,7 @@ Partial Public Class SchoolViewModel
       If WardLK Is Nothing Then Return Nothing
       If m_Ward_WardLK Is Nothing OrElse
         m_Ward_WardLK.ID <> Ward Then
+        m_Ward_WardLK = Nothing
         For Each x In WardLK
           If x.ID = Ward Then
             m_Ward_WardLK = x
