@@ -149,7 +149,7 @@ Partial Public Class ServiceTypeViewModel
                                 LKServiceTypeViewModelCollection.vmLK.Add(New LKServiceTypeViewModel With {
                                                                       .LKServiceTypeModel = oLKServiceTypeModel})
                             End If
-                        Else
+                        ElseIf LKServiceTypeViewModelCollection.vmLK IsNot Nothing Then
                             Dim lkvm As LKServiceTypeViewModel = LKServiceTypeViewModelCollection.vmLK.Where(Function(x) x.ID = Me.ItemModel.ServiceType).FirstOrDefault
                             If Not IsNothing(lkvm) Then
                                 lkvm.LKServiceTypeModel = oLKServiceTypeModel
@@ -164,7 +164,7 @@ Partial Public Class ServiceTypeViewModel
             ' On delete, the row is removed from the on-screen list before the booking site is
             ' told to delete the service type.
             Dim oLKSCRVM As LKServiceTypeViewModel = Nothing
-            If Not IsNothing(LKServiceTypeViewModelCollection) Then
+            If Not IsNothing(LKServiceTypeViewModelCollection) AndAlso Not IsNothing(LKServiceTypeViewModelCollection.vmLK) Then
                 oLKSCRVM = LKServiceTypeViewModelCollection.vmLK.Where(Function(x) x.ID = Me.ItemModel.ServiceType).FirstOrDefault
                 If Not IsNothing(oLKSCRVM) Then
                     Dim lk As LKServiceTypeModel = oLKSCRVM.LKServiceTypeModel
