@@ -152,7 +152,7 @@ Partial Public Class ResourceViewModel
                             If LKResourceViewModelCollection.vmLK IsNot Nothing Then
                                 LKResourceViewModelCollection.vmLK.Add(New LKResourceViewModel With {.LKResourceModel = LKResourceModel})
                             End If
-                        Else
+                        ElseIf LKResourceViewModelCollection.vmLK IsNot Nothing Then
                             Dim vmlk = LKResourceViewModelCollection.vmLK.Where(Function(x) x.ID = Me.ResourceID).FirstOrDefault
                             If vmlk IsNot Nothing Then
                                 vmlk.LKResourceModel = LKResourceModel
@@ -166,13 +166,15 @@ Partial Public Class ResourceViewModel
 
 
                 Dim vmlk As LKResourceViewModel = Nothing
-                If LKResourceViewModelCollection IsNot Nothing Then
+                If LKResourceViewModelCollection IsNot Nothing AndAlso LKResourceViewModelCollection.vmLK IsNot Nothing Then
 
 
                     ' The list entry is removed before the sync copy is deleted.
                     vmlk = LKResourceViewModelCollection.vmLK.Where(Function(x) x.ID = Me.ResourceID).FirstOrDefault
-                    Dim lkm As LKResourceModel = vmlk.LKResourceModel
-                    LKResourceViewModelCollection.vmLK.Remove(vmlk)
+                    If vmlk IsNot Nothing Then
+                        Dim lkm As LKResourceModel = vmlk.LKResourceModel
+                        LKResourceViewModelCollection.vmLK.Remove(vmlk)
+                    End If
                 End If
                 Await ResourceProxy.DeleteResourceToSyncAsync(True, Me.ResourceID, False)
 
