@@ -119,7 +119,7 @@ Partial Public Class PupilViewModel
 
                     If plkvmc IsNot Nothing Then
                         For Each PupilId As Guid In MyPupils.ObjectList
-                            RemoveLKPupil = plkvmc.vmLK.Where(Function(x) x.ID = PupilId).FirstOrDefault
+                            RemoveLKPupil = plkvmc.vmLK?.Where(Function(x) x.ID = PupilId).FirstOrDefault
                             'removed the updated pupil object so that is can be refreshed when the collection is reloaded with new data
                             If RemoveLKPupil IsNot Nothing Then plkvmc.vmLK.Remove(RemoveLKPupil)
 
