@@ -82,9 +82,9 @@ Public Class StudyMemberItemViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
-        ' ID must belong to an entry in vmList, because FirstOrDefault returns Nothing otherwise.
+        ' FirstOrDefault returns Nothing when no entry in vmList has this ID.
         Dim Item = (From ListItem As StudyMemberItemViewModel In vmList Where ListItem.ID = ID).FirstOrDefault
-        Item.RaisePropertyChanged("")
+        If Item IsNot Nothing Then Item.RaisePropertyChanged("")
     End Sub
 
     Sub IncrementUpdateStages()

@@ -87,9 +87,8 @@ Partial Public Class StudyMemberViewModelCollection
     Return StudyMemberViewModel
   End Function
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
-    ' ID must match an item in vmList. FirstOrDefault gives Nothing otherwise, and the cast
-    ' result is then used directly.
-    CType(vmList.Where(Function(amg) amg.ID.Equals(ID)).FirstOrDefault, Core.ViewModels.IBaseViewModel).RaisePropertyChanged("")
+    ' FirstOrDefault gives Nothing when no item in vmList has this ID, and nothing is raised.
+    CType(vmList.Where(Function(amg) amg.ID.Equals(ID)).FirstOrDefault, Core.ViewModels.IBaseViewModel)?.RaisePropertyChanged("")
   End Sub
   Public Sub IncrementUpdateStages()
     If Not ParentRecordCardViewModel Is Nothing Then

@@ -74,9 +74,8 @@ Public Class StudyPaymentViewModelCollection
 
 
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
-    ' The ID must be in the list, because FirstOrDefault returns Nothing otherwise and the call
-    ' then throws.
-    vmList.Where(Function(List) List.ID = ID).FirstOrDefault.RaisePropertyChanged("")
+    ' FirstOrDefault returns Nothing when the ID is not in the list, and nothing is raised.
+    vmList.Where(Function(List) List.ID = ID).FirstOrDefault?.RaisePropertyChanged("")
   End Sub
 
   Public Sub IncrementUpdateStages()

@@ -75,7 +75,7 @@ Partial Public Class TeacherContractYearAllowanceViewModelCollection
     End Function
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmList.Where(Function(x) x.ID = ID).FirstOrDefault.RaisePropertyChanged("")
+        vmList.Where(Function(x) x.ID = ID).FirstOrDefault?.RaisePropertyChanged("")
     End Sub
 
     Public Sub IncrementUpdateStages()

@@ -71,10 +71,9 @@ Public Class TeacherContractYearViewModelCollection
     End Function
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        ' The ID must belong to an item in vmList, because FirstOrDefault gives Nothing when
-        ' nothing matches.
+        ' FirstOrDefault gives Nothing when no item in vmList has this ID.
         Dim vmItem = vmList.Where(Function(List) List.ID = ID).FirstOrDefault
-        vmItem.RaisePropertyChanged("")
+        If vmItem IsNot Nothing Then vmItem.RaisePropertyChanged("")
     End Sub
 
     Public Sub IncrementUpdateStages()
