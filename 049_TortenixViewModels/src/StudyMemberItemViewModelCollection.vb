@@ -211,7 +211,8 @@ Public Class StudyMemberItemViewModelCollection
 
     Public Overrides Async Function LoadLookups() As Task(Of Boolean)
         ' The flag is set before the first await. A second call made while loading returns True at
-        ' once, before the lookup has arrived. A failed load is not retried.
+        ' once, before the lookup has arrived. A failed load shows its error and clears the flag,
+        ' so a later call retries it.
         If Me.LookupsLoaded Then Return True
         Me.LookupsLoaded = True
 
@@ -230,6 +231,8 @@ Public Class StudyMemberItemViewModelCollection
             Else
                 ' An empty list on failure keeps AvailableStudyItemLK from filtering Nothing.
                 Me.StudyItemLK = New List(Of LKStudyItemViewModel)
+                Me.LookupsLoaded = False
+                DisplayErrorMessage("Lookup StudyItem", obj.ErrorContext, Nothing)
             End If
 
 
@@ -242,7 +245,7 @@ Public Class StudyMemberItemViewModelCollection
 
         End If
 
-        Return True
+        Return Me.LookupsLoaded
 
     End Function
 

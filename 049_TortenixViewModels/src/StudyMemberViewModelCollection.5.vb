@@ -9,15 +9,16 @@ Partial Public Class StudyMemberViewModelCollection
 #Region "Lookups"
 
     ''' <summary>
-    ''' Loads the study, leave reason, bursary and VAT code pick-lists once per instance and
-    ''' always returns True, even when a server lookup fails.
+    ''' Loads the study, leave reason, bursary and VAT code pick-lists once per instance. A failed
+    ''' server lookup shows its error and returns False, so a later call loads them again.
     ''' </summary>
     Public Overrides Async Function LoadLookups() As Task(Of Boolean)
 
+        Dim _Loaded As Boolean = True
         If Not Me.LookupsLoaded Then
 
             ' Set before the first Await, so a call made while loading is still under way
-            ' returns True at once without waiting. A failed lookup is never retried.
+            ' returns True at once without waiting.
             Me.LookupsLoaded = True
 
             'Only load lookups if not a dependancy view model
@@ -37,9 +38,11 @@ Partial Public Class StudyMemberViewModelCollection
                 Next
                 Me.StudyLK = _StudyLK
             Else
-                ' A failed lookup leaves an empty list rather than Nothing and shows no error,
-                ' so the bound pick-list is simply blank.
+                ' A failed lookup leaves an empty list rather than Nothing, so the bound
+                ' pick-list is blank.
                 Me.StudyLK = New List(Of LKStudyViewModel)
+                _Loaded = False
+                DisplayErrorMessage("Error Loading Study Lookup", StudyLookupReply.ErrorContext.ToString)
             End If
             Me.RaisePropertyChanged("AvailableStudyLK")
             'Raise PropertyChanged to update display
@@ -59,6 +62,8 @@ Partial Public Class StudyMemberViewModelCollection
                 Me.LeaveReasonLK = _LeaveReasonLK
             Else
                 Me.LeaveReasonLK = New List(Of LKLeaveReasonViewModel)
+                _Loaded = False
+                DisplayErrorMessage("Error Loading LeaveReason Lookup", LeaveReasonLookupReply.ErrorContext.ToString)
             End If
             Me.RaisePropertyChanged("AvailableLeaveReasonLK")
             'Raise PropertyChanged to update display
@@ -78,6 +83,8 @@ Partial Public Class StudyMemberViewModelCollection
                 Me.BursaryLK = _BursaryLK
             Else
                 Me.BursaryLK = New List(Of LKBursaryViewModel)
+                _Loaded = False
+                DisplayErrorMessage("Error Loading Bursary Lookup", BursaryLookupReply.ErrorContext.ToString)
             End If
             Me.RaisePropertyChanged("AvailableBursaryLK")
             'Raise PropertyChanged to update display
@@ -99,14 +106,17 @@ Partial Public Class StudyMemberViewModelCollection
                 Me.VATCodeLK = _VATCodeLK
             Else
                 Me.VATCodeLK = New List(Of LKVATCodeViewModel)
+                _Loaded = False
+                DisplayErrorMessage("Error Loading VATCode Lookup", VATCodeLookupReply.ErrorContext.ToString)
             End If
             Me.RaisePropertyChanged("AvailableVATCodeLK")
             'Raise PropertyChanged to update display
             RaisePropertyChanged("VATCode_DisplayName")
             RaisePropertyChanged("VATCode_DisplayName")
+            If Not _Loaded Then Me.LookupsLoaded = False
 
         End If
-        Return True
+        Return _Loaded
 
     End Function
 
