@@ -2579,9 +2579,9 @@ Public Class StudyMemberItemViewModel
                 ' A search runs only when nothing is cached or the cached record has another ID.
                 ' The search is linear over the lookup list and stops at the first match.
                 If m_StudyItem_StudyItemLK Is Nothing OrElse m_StudyItem_StudyItemLK.ID <> StudyItem Then
+                    m_StudyItem_StudyItemLK = Nothing
                     If Not ParentCollection Is Nothing Then
-                        ' If no entry matches, the cache is not touched. The result can then still
-                        ' be the earlier record, or Nothing.
+                        ' If no entry matches, the result is Nothing.
                         For Each rec In ParentCollection.StudyItemLK
                             If rec.ID = StudyItem Then
                                 m_StudyItem_StudyItemLK = rec

@@ -360,6 +360,7 @@ Partial Public Class StudyMemberViewModel
                 ' longer equals Study. When the parent collection exists, its list is searched
                 ' instead of the local one.
                 If m_Study_StudyLK Is Nothing OrElse m_Study_StudyLK.ID <> Study Then
+                    m_Study_StudyLK = Nothing
                     If Not ParentCollection Is Nothing Then
                         For Each LK In ParentCollection.StudyLK
                             If LK.ID = Study Then
