@@ -88,8 +88,8 @@ Public Class LKUserGroupViewModelCollection
 
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        ' The ID must exist in vmLK; no match leaves nothing to call LookupChanged on.
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        ' An ID that is not in vmLK is ignored.
+        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
