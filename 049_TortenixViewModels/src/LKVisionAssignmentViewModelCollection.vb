@@ -80,9 +80,9 @@ Public Class LKVisionAssignmentViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        ' The lookup searches vmLK, so items hidden by the filter are refreshed too. The ID
-        ' must be present, because FirstOrDefault otherwise yields Nothing and the call fails.
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        ' The lookup searches vmLK, so items hidden by the filter are refreshed too. An ID
+        ' that is not in vmLK is ignored.
+        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
     '########################################################################
