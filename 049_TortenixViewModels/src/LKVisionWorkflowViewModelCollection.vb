@@ -82,9 +82,9 @@ Public Class LKVisionWorkflowViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        ' ID must belong to an entry in vmLK, because LookupChanged is called on the match.
+        ' An ID that is not in vmLK is ignored.
         Dim LKUpdate As LKVisionWorkflowViewModel = Me.vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-        LKUpdate.LookupChanged("")
+        If LKUpdate IsNot Nothing Then LKUpdate.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
