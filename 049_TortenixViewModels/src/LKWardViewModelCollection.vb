@@ -82,8 +82,8 @@ Public Class LKWardViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
 
-        ' ID must exist in vmLK, because FirstOrDefault gives Nothing when no ward matches.
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        ' An ID that is not in vmLK is ignored.
+        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
