@@ -66,7 +66,7 @@ Public Class MarketingListItemViewModelCollection
 	End Function
 
 	Public Overrides Sub RefreshModifiedItem(ID As Guid)
-		vmList.Where(Function(List) List.ID = ID).FirstOrDefault.RaisePropertyChanged("")
+		vmList.Where(Function(List) List.ID = ID).FirstOrDefault?.RaisePropertyChanged("")
 	End Sub
 
 	Public Sub IncrementUpdateStages()
