@@ -28,6 +28,9 @@ Public Class LKTuitionApplicantViewModelCollection
                                          Finally
                                              Threading.Interlocked.CompareExchange(m_LoadingFilter, Nothing, vFilter)
                                          End Try
+                                         ' Applicants loaded for a filter that has since changed are
+                                         ' dropped, so the next read loads for the current filter.
+                                         If vFilter <> LKFilter Then vmLK = Nothing
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
