@@ -79,11 +79,14 @@ Public Class LKTuitionApplicantViewModelCollection
 
     End Sub
     Public Overloads Sub SetSelected(Index As Integer)
+        ' A filter change during a load leaves no list to select from.
+        Dim Items = vmFilteredLK
+        If Items Is Nothing Then Return
         If Index = -1 Then
             ' Index -1 picks the first shown, non-archived item, or Nothing if there is none.
-            CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
+            CurrentLKModel = Items.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
         Else
-            CurrentLKModel = vmFilteredLK(Index)
+            CurrentLKModel = Items(Index)
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
@@ -96,21 +99,23 @@ Public Class LKTuitionApplicantViewModelCollection
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim vLookUpProxy As New Tortenix.DataProxy.TuitionApplicantProxy
         Dim vsret As Models.ServerLKModelListReplyContext(Of LKTuitionApplicantModel) = Await vLookUpProxy.TuitionApplicantLookupAsync(Predicate, UseMaster)
+        ' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+        Dim LoadedList As New Collections.ObjectModel.ObservableCollection(Of LKTuitionApplicantViewModel)
         If vsret.Success = False Then
             ' A failed load still leaves an empty, non-null collection, so the getter does not
             ' start another load on each read.
-            vmLK = New Collections.ObjectModel.ObservableCollection(Of LKTuitionApplicantViewModel)
+            vmLK = LoadedList
         Else
-            vmLK = New Collections.ObjectModel.ObservableCollection(Of LKTuitionApplicantViewModel)
             For Each nm As LKTuitionApplicantModel In vsret.ModelList
                 Dim newlk As New LKTuitionApplicantViewModel
                 newlk.LKTuitionApplicantModel = nm
                 newlk.ParentCollection = Me
-                vmLK.Add(newlk)
+                LoadedList.Add(newlk)
             Next
+            vmLK = LoadedList
         End If
         RaisePropertyChanged("vmFilteredLK")
-        If vmLK.Count > 0 Then SetSelected(-1)
+        If LoadedList.Count > 0 Then SetSelected(-1)
         Return vsret
     End Function
     Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
