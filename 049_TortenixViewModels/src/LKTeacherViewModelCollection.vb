@@ -19,8 +19,8 @@ Public Class LKTeacherViewModelCollection
                     ' GetFilteredLKList has already capped the list at LookupTakeNo, so here
                     ' archived entries are dropped after the cap and fewer than LookupTakeNo may
                     ' come back.
-                    If EnsembleViewModel.IncludeArchive Then Return FilteredList.Take(EnsembleViewModel.LookupTakeNo)
-                    Return FilteredList.Where(Function(x) Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
+                    If EnsembleViewModel.IncludeArchive Then Return FilteredList.Take(EnsembleViewModel.LookupTakeNo).ToList()
+                    Return FilteredList.Where(Function(x) Not x.Archive).Take(EnsembleViewModel.LookupTakeNo).ToList()
                 End If
                 If EnsembleViewModel.IncludeArchive Then
                     Return vmLK.Where(Function(x) x.LastName.ToLower().StartsWith(LKFilter.ToLower())).Take(EnsembleViewModel.LookupTakeNo)
