@@ -34,9 +34,9 @@ Public Class LKTortenixFormViewModelCollection
                     ' With no base filter result, entries whose description starts with LKFilter
                     ' are kept, ignoring case.
                     If EnsembleViewModel.IncludeArchive Then
-                        Return vmLK.Where(Function(x) x.TortenixFormDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.TortenixFormDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     Else
-                        Return vmLK.Where(Function(x) x.TortenixFormDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.TortenixFormDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     End If
                 End If
             Catch ex As Exception
