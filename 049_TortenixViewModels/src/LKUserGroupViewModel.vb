@@ -11,17 +11,17 @@ Public Class LKUserGroupViewModelCollection
         Get
             If vmLK Is Nothing Then Return Nothing
 
-            ' The Where and Take queries are deferred, so this Try only covers building them.
-            ' Errors raised while a caller enumerates the result are not caught here.
+            ' The filtered list is built inside this Try, so an error while filtering gives
+            ' Nothing.
             Try
                 Dim filteredList As IEnumerable(Of LKUserGroupViewModel) = DirectCast(GetFilteredLKList(), IEnumerable(Of LKUserGroupViewModel))
                 If filteredList IsNot Nothing Then filteredList = filteredList.Where(Function(x) x.UserGroupDsc.ToLower.StartsWith(LKFilter.ToLower))
 
                 If filteredList IsNot Nothing Then
                     If EnsembleViewModel.IncludeArchive = True Then
-                        Return filteredList.Take(EnsembleViewModel.LookupTakeNo)
+                        Return filteredList.Take(EnsembleViewModel.LookupTakeNo).ToList()
                     Else
-                        Return filteredList.Where(Function(x) Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
+                        Return filteredList.Where(Function(x) Not x.Archive).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     End If
                 End If
 
