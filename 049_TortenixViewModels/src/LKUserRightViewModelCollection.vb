@@ -43,10 +43,10 @@ Public Class LKUserRightViewModelCollection
         Else
 
           If EnsembleViewModel.IncludeArchive Then
-            Return vmLK.Where(Function(x) x.UserGroupDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+            Return vmLK.Where(Function(x) x.UserGroupDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
           Else
             ' The prefix match lowercases both sides, so "adm" matches "Administrators".
-            Return vmLK.Where(Function(x) x.UserGroupDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)      'Take limits the records shown
+            Return vmLK.Where(Function(x) x.UserGroupDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo).ToList()      'Take limits the records shown
           End If
         End If
 
