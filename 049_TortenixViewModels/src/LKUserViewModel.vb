@@ -33,9 +33,9 @@ Public Class LKUserViewModelCollection
                         ' Fallback match is a case-insensitive prefix test on EmailSignature
                         ' against LKFilter, e.g. filter "jo" matches "John Smith" but not
                         ' "Mary Jones".
-                        Return vmLK.Where(Function(x) x.EmailSignature.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.EmailSignature.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     Else
-                        Return vmLK.Where(Function(x) x.EmailSignature.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.EmailSignature.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     End If
                 End If
             Catch ex As Exception
