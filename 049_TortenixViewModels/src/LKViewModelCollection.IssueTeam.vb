@@ -33,9 +33,9 @@ Public Class LKIssueTeamViewModelCollection
                     ' The match is a case-insensitive prefix, so the filter "ab" matches "Abc
                     ' Team" but not "Team Ab". A null description or filter throws, and the
                     ' getter then returns Nothing.
-                    Return vmLK.Where(Function(x) x.IssueTeamDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                    Return vmLK.Where(Function(x) x.IssueTeamDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                 End If
-                Return vmLK.Where(Function(x) x.IssueTeamDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
+                Return vmLK.Where(Function(x) x.IssueTeamDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo).ToList()
 
             Catch ex As Exception
                 Return Nothing
