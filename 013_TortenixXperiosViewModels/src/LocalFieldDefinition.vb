@@ -11,7 +11,7 @@ Public Class LocalFieldDefinition
         If DataType Is GetType(String) Then
             Return DataValue
         Else
-            Return DataValue.ToString
+            Return If(DataValue Is Nothing, "", DataValue.ToString)
         End If
     End Function
 
@@ -25,7 +25,7 @@ Public Class LocalFieldDefinition
         If DataType Is GetType(String) Then
             Dim s As String = ""
             If DataValue IsNot Nothing Then
-                s = DataValue
+                s = CStr(DataValue).Replace("""", """""")
                 Dim idx As Integer = s.IndexOf(vbCrLf, StringComparison.Ordinal)
                 While idx >= 0
                     s = s.Substring(0, idx) + Chr(AscW(""""c)) + " & vbCrLf & " + Chr(AscW(""""c)) + s.Substring(idx + 2)
