@@ -20,9 +20,7 @@ Public Class QueryDefinition
 
             'representation
             Dim xnaAttribute As XmlAttribute
-            ' The root is taken as the document's second child node, so exactly one node,
-            ' usually the XML declaration, must come before it.
-            For Each xnaAttribute In doc.ChildNodes(1).Attributes
+            For Each xnaAttribute In doc.DocumentElement.Attributes
                 ' Attribute names match in any case, and unknown attributes are ignored.
                 Select Case xnaAttribute.Name.ToUpper
                     Case "TITLE"
@@ -40,7 +38,7 @@ Public Class QueryDefinition
             Next
 
             ' Only QUERY and PARAMETERS children are read; any other element is skipped.
-            For Each xndChildNode As XmlNode In doc.ChildNodes(1).ChildNodes
+            For Each xndChildNode As XmlNode In doc.DocumentElement.ChildNodes
                 Select Case xndChildNode.Name.ToUpper
                     Case "QUERY"
                         For Each xnaAttribute In xndChildNode.Attributes
@@ -54,7 +52,7 @@ Public Class QueryDefinition
                             ' text alone leaves SQLcmdText unchanged, and several QUERY
                             ' elements add to the same text.
                             If xndCDataNode.NodeType = XmlNodeType.CDATA Then
-                                Me.SQLcmdText = Me.SQLcmdText & xndChildNode.InnerText
+                                Me.SQLcmdText = Me.SQLcmdText & xndCDataNode.Value
                             End If
                         Next
                     Case "PARAMETERS"
@@ -102,7 +100,7 @@ Public Class QueryDefinition
                                                     Case "DATE"
                                                         objParameter.DataType = GetType(Date)
                                                     Case "GUID"
-                                                        objParameter.DataType = GetType(Integer)
+                                                        objParameter.DataType = GetType(Guid)
                                                 End Select
                                             Case "OPTIONAL"
                                                 ' Only "YES", in any case, makes a parameter
@@ -124,7 +122,7 @@ Public Class QueryDefinition
                                                 Next
                                                 For Each xndCDataNode As XmlNode In xndSQLNode.ChildNodes
                                                     If xndCDataNode.NodeType = XmlNodeType.CDATA Then
-                                                        objParameter.SQL = objParameter.SQL & xndSQLNode.InnerText
+                                                        objParameter.SQL = objParameter.SQL & xndCDataNode.Value
                                                     End If
                                                 Next
                                         End Select
