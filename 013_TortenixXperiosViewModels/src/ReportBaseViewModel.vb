@@ -34,6 +34,7 @@ Public Class ReportBaseViewModel
     Private m_HelpPopupVisible As Boolean = True
     Private m_DisplayContainerViewModel As IContainerViewModel
     Private m_DisplayReportCommand As Object
+    Private m_PreviewRunning As Boolean
     Private m_ReportCommand As Object
 
     Public Sub New()
@@ -253,19 +254,25 @@ Public Class ReportBaseViewModel
     Public Overridable ReadOnly Property ReportExplanation As String
 
     Private Async Sub DisplayReportCommandExecute(Param As Object)
-        If Await PreviewReportAsync() Then
-            HelpTimer.Stop()
-            DialogTitleAngle = 270
-            DialogDetailVisible = False
-            DialogWidth = "Auto"
-            ' ReportContainer is captured only on the first successful preview. Later hints for
-            ' either panel state go to that container.
-            If Not VertMsgDisplayed Then
-                ReportContainer = Param
-                HelpTimer.Start()
-                VertMsgDisplayed = True
+        If m_PreviewRunning Then Return
+        m_PreviewRunning = True
+        Try
+            If Await PreviewReportAsync() Then
+                HelpTimer.Stop()
+                DialogTitleAngle = 270
+                DialogDetailVisible = False
+                DialogWidth = "Auto"
+                ' ReportContainer is captured only on the first successful preview. Later hints for
+                ' either panel state go to that container.
+                If Not VertMsgDisplayed Then
+                    ReportContainer = Param
+                    HelpTimer.Start()
+                    VertMsgDisplayed = True
+                End If
             End If
-        End If
+        Finally
+            m_PreviewRunning = False
+        End Try
 
     End Sub
 
@@ -330,7 +337,7 @@ Public Class ReportBaseViewModel
                 Catch ex As Exception
                     ' Each report has its own handler, so one failure does not stop the remaining
                     ' reports.
-                    DisplayErrorMessage("Report operation terminated with the following error: " & InsightFunctions.GetCompleteErrorText(ex), "Reading Data", True)
+                    DisplayErrorMessage("Reading Data", "Report operation terminated with the following error: " & InsightFunctions.GetCompleteErrorText(ex), True)
                     Report.ErrorStatus = True
                     InsightViewModel.ProgressStage = ""
                 End Try
