@@ -80,7 +80,12 @@ Public Class ReportSerialiser
             CustomDefinitionWriter.WriteStartElement("Report")
         End If
 
-        SerializeReport(CustomDefinitionWriter, InsightReportDesign)
+        Try
+            SerializeReport(CustomDefinitionWriter, InsightReportDesign)
+        Catch
+            CustomDefinitionWriter.Close()
+            Throw
+        End Try
         CustomDefinitionWriter.WriteEndElement()
         CustomDefinitionWriter.Flush()
         CustomDefinitionWriter.Close()
@@ -692,9 +697,8 @@ Public Class ReportSerialiser
         writer.WriteStartElement("Formula")
         writer.WriteAttributeString("ReportElementName", Formula.ReportElement.Name)
         writer.WriteAttributeString("PropertyName", Formula.PropertyName)
-        ' This writes the runtime type's full name. ReadFormula routes on fixed type-name strings,
-        ' so renaming or moving the area, sub-area or formula classes changes which branch a
-        ' formula reaches.
+        ' This writes the runtime type's full name. ReadFormula routes on it, and on the older
+        ' Tortenix.Insight names, to find the area or sub-area the formula belongs to.
         writer.WriteAttributeString("ReportElementType", Formula.ReportElement.GetType.ToString)
 
         ' Only Boolean-typed formulas carry a Default and the formula text. Other formula types
@@ -899,9 +903,11 @@ Public Class ReportSerialiser
             customizationsettings.ConformanceLevel = Xml.ConformanceLevel.Fragment
             customizationsettings.IgnoreWhitespace = True
             customizationsettings.IgnoreComments = True
+            Dim Stream As System.IO.FileStream = Nothing
+            Dim CustomizationReader As Xml.XmlReader = Nothing
             Try
-                Dim Stream As New System.IO.FileStream(TemplateFileName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                Dim CustomizationReader As Xml.XmlReader = Xml.XmlReader.Create(Stream, customizationsettings)
+                Stream = New System.IO.FileStream(TemplateFileName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+                CustomizationReader = Xml.XmlReader.Create(Stream, customizationsettings)
                 CustomizationReader.MoveToContent()
                 If CustomizationReader.Name.ToLower = "template" Then
                     ' A separate serialiser keeps the template's DefinitionXMLVersion and sub-area
@@ -915,13 +921,14 @@ Public Class ReportSerialiser
                 Stream.Close()
                 Return Template
             Catch ex As Exception
-
-                BaseViewModel.DisplayErrorMessage("The associated template definition " & TemplateFileName & " could not be read " & ex.Message, "Open Template", True)
+                If CustomizationReader IsNot Nothing Then CustomizationReader.Close()
+                If Stream IsNot Nothing Then Stream.Close()
+                BaseViewModel.DisplayErrorMessage("Open Template", "The associated template definition " & TemplateFileName & " could not be read " & ex.Message, True)
                 Return Nothing
             End Try
 
         Else
-            BaseViewModel.DisplayErrorMessage("The associated template definition " & TemplateFileName & " does no exist", "Open Template", True)
+            BaseViewModel.DisplayErrorMessage("Open Template", "The associated template definition " & TemplateFileName & " does no exist", True)
             Return Nothing
         End If
     End Function
@@ -1142,7 +1149,6 @@ Public Class ReportSerialiser
                                 If TypeOf (CurrentElement) Is Band Then
                                     AreaBase.Name = CType(CurrentElement, Band).Name & "_Detail"
                                 End If
-                                ReadXMLLevel(Reader.Depth, Reader, AreaBase, InsightReportDesign)
 
                             Case "subarea"
                                 Dim NewSubArea As New SubArea(CType(CurrentElement, AreaBase))
@@ -1151,14 +1157,15 @@ Public Class ReportSerialiser
                                 ReadXMLLevel(Reader.Depth, Reader, NewSubArea, InsightReportDesign)
 
                             Case "displayobject"
-                                ' When the owner is an area, a new sub-area is added, but the
-                                ' object goes into the area's first sub-area. That is the new one
-                                ' only when the area had none.
+                                ' When the owner is an area, a sub-area is added only if the area
+                                ' has none, and the object goes into the area's first sub-area.
                                 If TypeOf (CurrentElement) Is AreaBase Then
-                                    Dim NewSubArea As New SubArea(CType(CurrentElement, AreaBase))
-                                    NewSubArea.Name = "SubArea_" & NextSubAreaID
-                                    NextSubAreaID += 1
-                                    CType(CurrentElement, AreaBase).SubAreas.Add(NewSubArea)
+                                    If CType(CurrentElement, AreaBase).SubAreas.Count = 0 Then
+                                        Dim NewSubArea As New SubArea(CType(CurrentElement, AreaBase))
+                                        NewSubArea.Name = "SubArea_" & NextSubAreaID
+                                        NextSubAreaID += 1
+                                        CType(CurrentElement, AreaBase).SubAreas.Add(NewSubArea)
+                                    End If
                                     ' The else path passes the owner straight through as a
                                     ' SubArea, so a display object here must sit inside a SubArea
                                     ' or a pre-version-3 generated one.
@@ -1184,10 +1191,11 @@ Public Class ReportSerialiser
 
 ExitSelect:
                     Catch ex As Exception
-                        ' A failing element is reported and reading carries on from wherever the
-                        ' reader stopped, so one bad element does not abort the load. The design
-                        ' may then be partly filled.
+                        ' A failing element is reported and reading carries on with the next
+                        ' node, so one bad element does not abort the load. The design may then
+                        ' be partly filled.
                         Bootstrapper.PlatformHelper.DisplayErrorMessage("Read Definition", ex.Message, True)
+                        ExitLoop = True
                     End Try
                 Else
                     ExitLoop = True
@@ -1340,6 +1348,7 @@ ExitSelect:
         Dim Background As String = "Transparent"
         Dim Foreground As String = "Black"
         Dim LocalFieldName As String = ""
+        Dim VisibleValue As String = ""
 
         Dim _DisplayObject As DisplayObject
         Do While Reader.MoveToNextAttribute
@@ -1375,6 +1384,8 @@ ExitSelect:
                     Opacity = Reader.Value
                 Case "localfieldname"
                     LocalFieldName = Reader.Value
+                Case "visible"
+                    VisibleValue = Reader.Value
                 Case "displayobjecttype"
                     Select Case Reader.Value.ToLower
 
@@ -1506,6 +1517,13 @@ ExitSelect:
                 SubInsightReportDesign.Name = Name
                 _DisplayObject = New SubReport(SubArea, SubInsightReportDesign)
                 _DisplayObject.Name = Name
+                If VisibleValue <> "" Then
+                    If VisibleValue.ToLower = "formula" Then
+                        _DisplayObject.Visible = New BooleanFormula(_DisplayObject, "Visible", True)
+                    Else
+                        _DisplayObject.Visible = New BooleanFormula(_DisplayObject, "Visible", VisibleValue)
+                    End If
+                End If
                 SubArea.DisplayObjects.Add(_DisplayObject)
                 ' ReadSubReportAttributes steps onto the nested SubReport element. Its body is
                 ' then read at that depth with the sub-report as both owner and design, so
@@ -2106,7 +2124,7 @@ ExitSelect:
 
         'Now check for the AreaBase case, if the report element is not a localfield or report formula
         If Not LocalFieldDefinitionFormula Then
-            If ReportElementType = "" Or ReportElementType = "Tortenix.Insight.AreaBase" Or ReportElementType = "Tortenix.Insight.Detail" Or ReportElementType = "Tortenix.Insight.Footer" Or ReportElementType = "Tortenix.Insight.Header" Then
+            If ReportElementType = "" Or ReportElementType = "Tortenix.Insight.AreaBase" Or ReportElementType = "Tortenix.Insight.Detail" Or ReportElementType = "Tortenix.Insight.Footer" Or ReportElementType = "Tortenix.Insight.Header" Or ReportElementType = GetType(AreaBase).ToString Or ReportElementType = GetType(Detail).ToString Or ReportElementType = GetType(Footer).ToString Or ReportElementType = GetType(Header).ToString Then
                 'the formula is on an area base, so find the area and then find the property
                 Dim InsightArea = InsightFunctions.FindArea(InsightReportDesign, AreaName)
                 If InsightArea IsNot Nothing Then
@@ -2135,7 +2153,7 @@ ExitSelect:
 
         'Now check for the Subarea case
         If Not LocalFieldDefinitionFormula Then
-            If ReportElementType = "" Or ReportElementType = "Tortenix.Insight.SubArea" Then
+            If ReportElementType = "" Or ReportElementType = "Tortenix.Insight.SubArea" Or ReportElementType = GetType(SubArea).ToString Then
                 'the formula is on a sub area, so find the sub area and then find the property
                 Dim InsightSubArea = InsightFunctions.FindSubArea(InsightReportDesign, AreaName)
                 If InsightSubArea IsNot Nothing Then
