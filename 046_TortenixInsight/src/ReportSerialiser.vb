@@ -110,7 +110,12 @@ Friend Class ReportSerialiser
             writer.WriteStartElement("Report")
         End If
 
-        SerializeReport(writer, InsightReportDesign)
+        Try
+            SerializeReport(writer, InsightReportDesign)
+        Catch
+            writer.Close()
+            Throw
+        End Try
 
         writer.WriteEndElement()
 
@@ -1296,7 +1301,6 @@ Friend Class ReportSerialiser
                                     If TypeOf CurrentElement Is Band Then
                                         AreaBase.Name = DirectCast(CurrentElement, Band).Name & "_Detail"
                                     End If
-                                    ReadXMLLevel(Reader.Depth, Reader, AreaBase, InsightReportDesign)
                                 Case "subarea"
                                     ' Sub-areas belong to the area being read, so
                                     ' CurrentElement must be an AreaBase here.
@@ -1307,10 +1311,12 @@ Friend Class ReportSerialiser
                                 Case "displayobject"
                                     'BAD Insight classes have different structure to XML
                                     If TypeOf CurrentElement Is AreaBase Then
-                                        Dim SubArea As New SubArea(CurrentElement)
-                                        SubArea.Name = "SubArea_" & NextSubAreaID
-                                        NextSubAreaID += 1
-                                        DirectCast(CurrentElement, AreaBase).SubAreas.Add(SubArea)
+                                        If DirectCast(CurrentElement, AreaBase).SubAreas.Count = 0 Then
+                                            Dim SubArea As New SubArea(CurrentElement)
+                                            SubArea.Name = "SubArea_" & NextSubAreaID
+                                            NextSubAreaID += 1
+                                            DirectCast(CurrentElement, AreaBase).SubAreas.Add(SubArea)
+                                        End If
                                         ' Display objects that sit directly inside an area are
                                         ' placed in its first sub-area.
                                         ReadDisplayObjectAttributes(Reader, DirectCast(CurrentElement, AreaBase).SubAreas(0), InsightReportDesign)
@@ -1335,6 +1341,7 @@ Friend Class ReportSerialiser
                             ' A failure in one element is only shown to the user. The loop
                             ' goes on with the next node, so a partly read design still loads.
                             MsgBox(ex.Message)
+                            MoveToNextElement = True
                         End Try
 
                     Else
@@ -1509,6 +1516,7 @@ Friend Class ReportSerialiser
         Dim HorizontalAlignment As HorizontalAlignment = HorizontalAlignment.Left
         Dim VerticalAlignment As VerticalAlignment = VerticalAlignment.Top
         Dim LocalFieldName As String = ""
+        Dim VisibleValue As String = ""
 
         Dim DisplayObject As DisplayObject
 
@@ -1541,6 +1549,8 @@ Friend Class ReportSerialiser
                     Opacity = CType(Reader.Value, Double)
                 Case "localfieldname"
                     LocalFieldName = Reader.Value
+                Case "visible"
+                    VisibleValue = Reader.Value
 
                 Case "displayobjecttype"
                     Select Case Reader.Value.ToLower
@@ -1655,6 +1665,13 @@ Friend Class ReportSerialiser
                 ' so its areas, definitions and formulas attach to it.
                 DisplayObject = New SubReport(SubArea, InsightSubReportDesign)
                 DisplayObject.Name = Name
+                If VisibleValue <> "" Then
+                    If VisibleValue.ToLower = "formula" Then
+                        DisplayObject.Visible = New BooleanFormula(DisplayObject, "Visible", True)
+                    Else
+                        DisplayObject.Visible = New BooleanFormula(DisplayObject, "Visible", VisibleValue)
+                    End If
+                End If
                 SubArea.DisplayObjects.Add(DisplayObject)
 
                 ReadSubReportAttributes(InsightSubReportDesign, Reader)
