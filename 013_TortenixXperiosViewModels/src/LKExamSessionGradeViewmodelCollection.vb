@@ -36,7 +36,7 @@ Public Class LKExamSessionGradeViewModelCollection
                     ' later through property change notifications.
                     Return Nothing
                 Else
-                    Dim _filtered As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim _filtered As IEnumerable(Of LKExamSessionGradeViewModel) = GetFilteredLKList()
                     If _filtered IsNot Nothing Then
                         Return _filtered
                     Else
@@ -77,7 +77,7 @@ Public Class LKExamSessionGradeViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault?.LookupChanged("")
 
     End Sub
 
