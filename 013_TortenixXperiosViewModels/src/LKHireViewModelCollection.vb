@@ -22,7 +22,7 @@ Public Class LKHireViewModelCollection
                     End If
                     Return Nothing
                 End If
-                Dim FilteredLK As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim FilteredLK As IEnumerable(Of LKHireViewModel) = GetFilteredLKList()
                 If FilteredLK IsNot Nothing Then Return DirectCast(FilteredLK, IEnumerable(Of LKHireViewModel))
                 If XperiosViewModel.IncludeArchive Then Return VMLK.Take(XperiosViewModel.LookupTakeNo)
                 Return VMLK.Where(Function(x) Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
@@ -57,9 +57,8 @@ Public Class LKHireViewModelCollection
 #Region "Refresh"
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        ' The ID must be in VMLK; with no match LKVM is Nothing.
-        Dim LKVM = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        LKVM.LookupChanged("")
+        Dim LKVM = VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault
+        If LKVM IsNot Nothing Then LKVM.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
