@@ -21,7 +21,7 @@ Public Class LKIssueEventAttachmentViewModelCollection : Inherits LKBaseViewMode
                         Return Nothing
                     End If
                 Else
-                    Dim VMFOut As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim VMFOut As IEnumerable(Of LKIssueEventAttachmentViewModel) = GetFilteredLKList()
                     If VMFOut IsNot Nothing Then
                         Return VMFOut
                     Else
@@ -65,7 +65,7 @@ Public Class LKIssueEventAttachmentViewModelCollection : Inherits LKBaseViewMode
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.LKIssueEventAttachmentModel.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK?.Where(Function(x) x.LKIssueEventAttachmentModel.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
