@@ -36,7 +36,7 @@ Public Class LKIssueEventViewModelCollection
 
                 End If
 
-                Dim ret As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim ret As IEnumerable(Of LKIssueEventViewModel) = GetFilteredLKList()
                 ' A non-null result from GetFilteredLKList skips both the archive filter and the
                 ' LookupTakeNo limit.
                 If ret IsNot Nothing Then
@@ -81,7 +81,7 @@ Public Class LKIssueEventViewModelCollection
 
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.LKIssueEventModel.IssueEventID = ID).FirstOrDefault.LookupChanged()
+        VMLK?.Where(Function(x) x.LKIssueEventModel.IssueEventID = ID).FirstOrDefault?.LookupChanged()
 
 
     End Sub
