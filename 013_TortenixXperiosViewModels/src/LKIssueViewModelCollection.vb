@@ -5,7 +5,7 @@ Public Class LKIssueViewModelCollection : Inherits LKBaseViewModelCollection
 
     Public ReadOnly Property VMFilteredLK() As IEnumerable(Of LKIssueViewModel)
         Get
-            Dim MyList As IEnumerable(Of LKContactViewModel)
+            Dim MyList As IEnumerable(Of LKIssueViewModel)
             Try
                 If Me.VMLK Is Nothing Then
                     If Me.GettingData = True Then Return Nothing
@@ -70,8 +70,8 @@ Public Class LKIssueViewModelCollection : Inherits LKBaseViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         'Retrieving required Item
-        Dim LK As LKIssueViewModel = Me.VMLK.Where(Function(l) l.ID = ID).FirstOrDefault
-        LK.LookupChanged("")
+        Dim LK As LKIssueViewModel = Me.VMLK?.Where(Function(l) l.ID = ID).FirstOrDefault
+        If LK IsNot Nothing Then LK.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
