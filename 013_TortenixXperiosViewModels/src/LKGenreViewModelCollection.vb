@@ -87,8 +87,8 @@ Public Class LKGenreViewModelCollection
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
     'Refresh the specified ListItem in the underlying collection
-    Dim lki = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-    lki.LookupChanged("")
+    Dim lki = VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault
+    If lki IsNot Nothing Then lki.LookupChanged("")
   End Sub
 
   ''' <summary>
