@@ -73,9 +73,8 @@ Public Class LKGroupEquipmentViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim vm = Me.VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        ' ID must be in VMLK. FirstOrDefault returns Nothing otherwise, and this call then throws.
-        vm.LookupChanged("")
+        Dim vm = Me.VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault
+        If vm IsNot Nothing Then vm.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
