@@ -69,8 +69,9 @@ Public Class LKIssueClassificationViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If VMLK Is Nothing Then Exit Sub
         Dim SelVM As LKIssueClassificationViewModel = (From x In VMLK Where x.ID = ID).FirstOrDefault
-        SelVM.LookupChanged("")
+        If SelVM IsNot Nothing Then SelVM.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
