@@ -81,7 +81,7 @@ Public Class LKPayScaleViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
     '###########
