@@ -65,8 +65,9 @@ Public Class LKPersonaViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If VMLK Is Nothing Then Exit Sub
         Dim item As LKPersonaViewModel = (From x In VMLK Where x.ID = ID).FirstOrDefault
-        item.LookupChanged("")
+        If item IsNot Nothing Then item.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
