@@ -70,8 +70,8 @@ Public Class LKDebtorViewModelCollection
 	End Sub
 
 	Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim vm As LKDebtorViewModel = VMLK.Where(Function(x) x.LKDebtorModel.ID = ID).FirstOrDefault
-        vm.LookupChanged("")
+        Dim vm As LKDebtorViewModel = VMLK?.Where(Function(x) x.LKDebtorModel.ID = ID).FirstOrDefault
+        If vm IsNot Nothing Then vm.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
@@ -104,23 +104,23 @@ Public Class LKDebtorViewModelCollection
 			Dim lastname As String = LKFilter.Substring(LKFilter.IndexOf(" ") + 1).ToLower
 			vmList = VMLK.Where(Function(x) If(x.Individual, x.FirstName.ToLower.StartsWith(firstname) And x.LastName.ToLower.StartsWith(lastname), x.ContactName.ToLower.StartsWith(firstname) And
 																																(x.ContactName.Contains(" ") AndAlso x.ContactName.Split(" ")(1).ToLower.StartsWith(lastname))) _
-																				   OrElse x.PostCode.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo).OrderBy(Function(x) (x.SortName))
+																				   OrElse x.PostCode.ToLower.StartsWith(LKFilter.ToLower)).OrderBy(Function(x) (x.SortName)).Take(XperiosViewModel.LookupTakeNo)
 			Return vmList
 		ElseIf LKFilter.Contains("@") Then
-			vmList = VMLK.Where(Function(x) x.Email.ToLower.Equals(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo).OrderBy(Function(x) (x.SortName))
+			vmList = VMLK.Where(Function(x) x.Email.ToLower.Equals(LKFilter.ToLower)).OrderBy(Function(x) (x.SortName)).Take(XperiosViewModel.LookupTakeNo)
 			Return vmList
 		ElseIf Char.IsNumber(LKFilter.First) Then
 			vmList = VMLK.Where(Function(x) (x.LandLine1.Replace(" ", "").Replace("(", "").Replace(")", "").Equals(LKFilter) = True _
 												 Or x.Mobile1.Replace(" ", "").Replace("(", "").Replace(")", "").Equals(LKFilter) = True _
 												Or x.LandLine1.Replace(" ", "").Replace("(", "").Replace(")", "").Equals(LKFilter) = True _
-												Or x.LandLine1.Replace(" ", "").Replace("(", "").Replace(")", "").Equals(LKFilter) = True)).Take(XperiosViewModel.LookupTakeNo).OrderBy(Function(x) (x.SortName))
+												Or x.LandLine1.Replace(" ", "").Replace("(", "").Replace(")", "").Equals(LKFilter) = True)).OrderBy(Function(x) (x.SortName)).Take(XperiosViewModel.LookupTakeNo)
 			Return vmList
 		Else
 			vmList = VMLK.Where(Function(x) (x.Individual AndAlso x.LastName.ToLower.StartsWith(LKFilter.ToLower) = True) Or
 											  (Not x.Individual And (x.ContactName.ToLower.StartsWith(LKFilter.ToLower) Or
 																		(x.ContactName.Contains(" ") AndAlso x.ContactName.Contains(" ") AndAlso x.ContactName.Split(" ")(1).ToLower.StartsWith(LKFilter.ToLower)))) Or
 											   x.PostCode.ToLower.StartsWith(LKFilter.ToLower.ToLower) = True Or
-											   x.AccountNo.ToLower.StartsWith(LKFilter.ToLower.ToLower) = True).Take(XperiosViewModel.LookupTakeNo).OrderBy(Function(x) (x.SortName))
+											   x.AccountNo.ToLower.StartsWith(LKFilter.ToLower.ToLower) = True).OrderBy(Function(x) (x.SortName)).Take(XperiosViewModel.LookupTakeNo)
 			Return vmList
 		End If
 	End Function
