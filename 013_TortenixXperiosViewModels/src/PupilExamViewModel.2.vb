@@ -561,10 +561,9 @@ Partial Public Class PupilExamViewModel
           ' pattern is skipped.
           If UserGetFormattedValue("TimeOfExam", TheFormattedValue) = False Then
             If TimeOfExam.HasValue Then
-              ' Formats with the UI culture, so month abbreviations follow the display language:
-              ' two-digit day, abbreviated month, two-digit year, separated by hyphens. With no
-              ' date the result stays blank.
-              TheFormattedValue = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", TimeOfExam)
+              ' Formats with the short time pattern of the UI culture, so the time of day
+              ' appears in this text. With no time the result stays blank.
+              TheFormattedValue = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:t}", TimeOfExam)
             End If
           End If
           Return TheFormattedValue
