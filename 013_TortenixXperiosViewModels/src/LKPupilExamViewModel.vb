@@ -432,9 +432,9 @@ Public Class LKPupilExamViewModel
 				' A missing time leaves the formatted text empty.
 				If Me.TimeOfExam Is Nothing Then
 				Else
-					' This uses the same day-month-year pattern as DateOfExam, so no time of
-					' day appears in this text.
-					value_fmt = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Me.TimeOfExam)
+					' This uses the short time pattern of the UI culture, so the time of day
+					' appears in this text.
+					value_fmt = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:t}", Me.TimeOfExam)
 				End If
 			End If
 			Return value_fmt
