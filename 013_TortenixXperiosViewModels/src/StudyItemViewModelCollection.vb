@@ -266,8 +266,7 @@ Public Class StudyItemViewModelCollection
   End Property
   Public ReadOnly Property Total_ColLabel As String
     Get
-      ' The key contains a space and must match the translation entries exactly as written.
-      Return XperiosLanguage.GetLanguageString("Total ColLabel", "Total")
+      Return XperiosLanguage.GetLanguageString("Total_ColLabel", "Total")
     End Get
   End Property
 
