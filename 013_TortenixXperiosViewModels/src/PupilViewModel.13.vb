@@ -128,7 +128,7 @@ Partial Public Class PupilViewModel
 
     Public ReadOnly Property Relationship_Label() As String
         Get
-            Return XperiosLanguage.GetLanguageString("Relationship_Label", "Name")
+            Return XperiosLanguage.GetLanguageString("Relationship_Label", "Relationship")
         End Get
     End Property
 
