@@ -36,7 +36,7 @@ Public Class LKAuditionExamBoardViewModelCollection
                     End If
                     Return Nothing
                 End If
-                Dim FilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim FilteredList As IEnumerable(Of LKAuditionExamBoardViewModel) = GetFilteredLKList()
                 ' A non-null result from GetFilteredLKList is returned as is, without the archive
                 ' filter or the LookupTakeNo cap.
                 If FilteredList IsNot Nothing Then Return FilteredList
