@@ -28,7 +28,7 @@ Public Class LKHireBillingViewModelCollection
                     End If
                     Return Nothing
                 End If
-                Dim BaseResult As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim BaseResult As IEnumerable(Of LKHireBillingViewModel) = GetFilteredLKList()
                 ' A base filter result is returned as is, without the archive filter or the
                 ' LookupTakeNo cap.
                 If BaseResult IsNot Nothing Then Return BaseResult
