@@ -30,7 +30,7 @@ Public Class LKResourceViewModelCollection
                     ' The list stays empty until the load raises vmFilteredLK.
                     Return Nothing
                 Else
-                    Dim mTemp As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim mTemp As IEnumerable(Of LKResourceViewModel) = GetFilteredLKList()
 
                     ' A non-Nothing result from GetFilteredLKList takes precedence over the
                     ' archive and take limits below.
