@@ -1457,10 +1457,9 @@ Public Class LKContactViewModel
             End If
         End Get
         Set(value As String)
-            ' This needs a loaded profile, because with ZendevioContactModel Nothing the
-            ' member access raises NullReferenceException. Reading ZendevioContactModel here
-            ' can also start the background lookup.
-            If ChangePropertyValue(ZendevioContactModel.EmailSignIn, value, "") Then
+            ' Nothing is written until the profile has loaded. Reading ZendevioContactModel
+            ' here can also start the background lookup.
+            If ZendevioContactModel IsNot Nothing AndAlso ChangePropertyValue(ZendevioContactModel.EmailSignIn, value, "") Then
                 RaisePropertyChanged("ZendevioSignIn")
                 RaisePropertyChanged("ZendevioSignIn_Visible")
             End If
@@ -1501,9 +1500,8 @@ Public Class LKContactViewModel
             End If
         End Get
         Set(value As String)
-            ' Like the sign-in setter, this needs a loaded profile, because the member access
-            ' on a Nothing model raises NullReferenceException.
-            If ChangePropertyValue(ZendevioContactModel.ZendevioName, value, "") Then
+            ' Like the sign-in setter, nothing is written until the profile has loaded.
+            If ZendevioContactModel IsNot Nothing AndAlso ChangePropertyValue(ZendevioContactModel.ZendevioName, value, "") Then
                 RaisePropertyChanged("ZendevioName")
                 RaisePropertyChanged("ZendevioName_Visible")
             End If
