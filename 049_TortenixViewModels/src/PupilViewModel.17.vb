@@ -71,28 +71,29 @@ Partial Public Class PupilViewModel
 
     Public Overrides Async Function AfterUpdateUserCode() As Task(Of ServerReplyContext)
 
-        ' Each update below replaces sr, so the reply returned is from the last step that ran.
+        ' Each step below runs only while the steps before it succeeded, so a failed reply is
+        ' the one returned.
         Dim sr As ServerReplyContext = Await MyBase.AfterUpdateUserCode()
 
-        If Me.AuditionApplicantViewModelCollection IsNot Nothing Then
+        If sr.Success AndAlso Me.AuditionApplicantViewModelCollection IsNot Nothing Then
             sr = Await Me.AuditionApplicantViewModelCollection.UpdateApplicantsAsync()
         End If
 
-        If Me.EventDelegateViewModelCollection IsNot Nothing Then
+        If sr.Success AndAlso Me.EventDelegateViewModelCollection IsNot Nothing Then
             sr = Await Me.EventDelegateViewModelCollection.UpdateDelegatesAsync()
         End If
 
-        If Me.ExamSessionApplicantViewModelCollection IsNot Nothing Then
+        If sr.Success AndAlso Me.ExamSessionApplicantViewModelCollection IsNot Nothing Then
             sr = Await Me.ExamSessionApplicantViewModelCollection.UpdateApplicantsAsync()
         End If
 
-        If Me.StudyMemberViewModelCollection IsNot Nothing Then
+        If sr.Success AndAlso Me.StudyMemberViewModelCollection IsNot Nothing Then
             sr = Await Me.StudyMemberViewModelCollection.UpdateMembersAsync()
         End If
 
         'Now check to see if any of the contact info has changed. If it has, this info
         'might be replicated across the other 'pupils' that this contact represents
-        If Me.ItemModel.WasAddedOrModified() Then
+        If sr.Success AndAlso Me.ItemModel.WasAddedOrModified() Then
 
             ' The state is captured before GetItem reloads the record, and is put back only when
             ' that reload succeeds.
