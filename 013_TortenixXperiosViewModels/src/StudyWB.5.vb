@@ -49,7 +49,9 @@ Partial Public Class StudyWB
         'sets values from ledger transaction model
         dlInvoiceLine.TransID = InvoiceTransID
         dlInvoiceLine.Status = "A"
-        dlInvoiceLine.TransLineNo = 1
+        If Not Parent.LinkModels.ContainsKey("InvoiceLine") Then Parent.LinkModels.Add("InvoiceLine", New List(Of IImportLinkedList))
+        Parent.LinkModels("InvoiceLine").Add(New ImportInvoice With {.TransID = InvoiceTransID})
+        dlInvoiceLine.TransLineNo = Parent.LinkModels("InvoiceLine").Where(Function(x) CType(x, ImportInvoice).TransID = InvoiceTransID).Count
         dlInvoiceLine.TransType = 110
         dlInvoiceLine.VATCode = Parent.VatCode
         ' With rate and VAT value both zero, GoodsValue carries the whole net charge.
