@@ -280,6 +280,7 @@ Public Class SchoolActivityWB
                 End If
                 SessionCount += 1
                 i += 1
+                DiaryDate = GetNextDateTime(DiaryDate, ActivityPlanYearViewModel.Frequency)
             End While
         Next
 
