@@ -1668,14 +1668,17 @@ Public Class PupilActivityWB
 
         ' Diary Item
         Using DiaryProxy As New DiaryProxy
-            ' Each diary line of the plan year dated after FromDate gets a pupil-owned copy with
+            ' Each session of the plan year dated after FromDate gets one pupil-owned copy with
             ' the same session number, start time and sub-location.
             Dim DiaryReply As ServerModelListReplyContext(Of LKDiaryModel) = Await DiaryProxy.DiaryLookupByActivityPlanYearAsync(ActivityPlanYearViewModel.ActivityPlanYear, False)
             If Not DiaryReply.Success Then
                 ErrorAction("Commit failed reading diary " & DiaryReply.ErrorContext.Message)
                 Return False
             End If
+            Dim SessionsDone As New HashSet(Of Integer)
             For Each DiaryLine As LKDiaryModel In DiaryReply.ModelList
+                ' Venue, teacher and pupil entries share a SessionNo, so each session is taken once.
+                If Not SessionsDone.Add(DiaryLine.SessionNo) Then Continue For
                 Dim LocalDate As Date = DiaryLine.StartDateTime.Value.Date
                 ' Only sessions dated strictly after FromDate are copied to the pupil. A session
                 ' on the start date itself gets no pupil entry. Comparing against a Date? that is
