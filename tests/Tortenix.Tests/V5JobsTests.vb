@@ -14,7 +14,8 @@ Imports Zendevio.Models
 
 ' V5's jobs on the data server's stand-in, started as Startup.Main and V5's winSplash start it (the
 ' WPF windows aside): the user's rights and menu, a card's toolbar Delete, the Event card's Add and
-' mail, the manager's portal parameters card, a contact's association deleted, an adjustment cancelled.
+' mail, the manager's portal parameters card, a contact's association deleted, an adjustment cancelled,
+' an activity import's sessions.
 <Collection("LocalDatabase")>
 Public Class V5JobsTests
     Implements IDisposable
@@ -316,6 +317,58 @@ Public Class V5JobsTests
 
         Assert.Null((Await New DLInvoiceLineProxy().DLInvoiceLineLookupItemAsync(Line.TransLineID)).Model)
         Assert.Empty(Platform.Errors)
+    End Function
+
+    ''' <summary>
+    ''' The academic year that V5's import takes (ImportModelBase.CrossRef: this year's number, from
+    ''' September) in the local cache that its lookups read, with three terms; the first term's first
+    ''' session falls on the first Wednesday of September. The configured year starts in September.
+    ''' </summary>
+    Private Async Function ImportYearAsync() As Task(Of Date)
+        EnsembleViewModel.CurrentConfiguration.StartAcademicYearMonth = 9
+        Dim YearNo = If(Date.Now.Month < 9, Date.Now.Year - 1, Date.Now.Year)
+        Dim FirstSession = New Date(YearNo, 9, 1)
+        Do Until FirstSession.DayOfWeek = DayOfWeek.Wednesday
+            FirstSession = FirstSession.AddDays(1)
+        Loop
+        Dim Year As New syncAcademicYearModel With {.AcademicYear = Guid.NewGuid, .AcademicYearDsc = $"{YearNo}/{YearNo + 1}", .AcademicYearNo = YearNo, .DefaultFirstSession = FirstSession}
+        Stored(Await New AcademicYearProxy().UpdateAcademicYearToSyncAsync(True, Year))
+        For Each Term In {(1, FirstSession), (2, New Date(YearNo + 1, 1, 6)), (3, New Date(YearNo + 1, 4, 21))}
+            Stored(Await New AcademicYearTermProxy().UpdateAcademicYearTermToSyncAsync(True, New syncAcademicYearTermModel With {.AcademicYearTerm = Guid.NewGuid, .AcademicYear = Year.AcademicYear,
+                .AcademicYearTermDsc = $"Term {Term.Item1}", .TermNo = CByte(Term.Item1), .FromDate = Term.Item2, .ToDate = Term.Item2.AddDays(80), .DefaultFirstSession = Term.Item2}))
+        Next
+        Return FirstSession
+    End Function
+
+    ''' <summary>
+    ''' V5's activity import as 050's SpreadsheetImportViewModel runs it (each row's Validate and
+    ''' CrossRef, then the dependency records): a row on Mondays over a three-week term writes its
+    ''' plan's sessions on the term's first three Mondays.
+    ''' </summary>
+    <Fact>
+    Public Async Function ActivityImportWritesAMondayRowsSessionsOnSuccessiveMondays() As Task
+        Await StartAsync()
+        Dim FirstSession = Await ImportYearAsync()
+        ' The lookups' tables that the stand-in's first sync doesn't bring (the activity lookup joins the activity groups).
+        Assert.True(New ActivityGroupProxy().ValidateLocalTable().Success)
+        Assert.True(New DebtorProxy().ValidateLocalTable().Success)
+        Assert.True(New PupilProxy().ValidateLocalTable().Success)
+        ' The centre and school tuition service types, as CrossRef keeps them on the import once found.
+        Dim Import As New DataImportViewModel With {.LinkModels = New Dictionary(Of String, List(Of IImportLinkedList)),
+            .CentreDirectServiceType = Guid.NewGuid, .SchoolDirectServiceType = Guid.NewGuid}
+        Dim Row As New PupilActivityWB With {.CentreName = "Riverside Centre", .ActivityName = "Violin", .Term1Weeks = 3, .Day = "Monday", .Duration = 30,
+            .PupilNo = 3001, .FirstName = "Ben", .LastName = "Reed", .Gender = "M", .ParentFirstName = "Kate", .ParentLastName = "Reed",
+            .PrivateEmail = "kate.reed@example.org", .AccountNo = "R3001", .FromDate = FirstSession, .LessonType = "I"}
+        Dim Errors As New List(Of String)
+
+        Assert.True(Await Row.Validate(Sub(Code, Message) Errors.Add(Message)), String.Join(" | ", Errors))
+        Assert.True(Await Row.CrossRef(Import, AddressOf Errors.Add), String.Join(" | ", Errors))
+        Assert.True(Await New PupilActivityWB().CommitDependencyRecords(Import, Sub(Count, Stage, Dsc)
+                                                                                End Sub, AddressOf Errors.Add), String.Join(" | ", Errors))
+
+        Dim Sessions = (Await New DiaryProxy().GetDiaryByOwnerAsync(Row.VenueID)).ModelList
+        Dim Monday = FirstSession.AddDays(5)
+        Assert.Equal({Monday, Monday.AddDays(7), Monday.AddDays(14)}, Sessions.Select(Function(x) x.StartDateTime.Value.Date).OrderBy(Function(x) x).ToArray())
     End Function
 
     ''' <summary>
