@@ -10,7 +10,7 @@ Imports Xunit
 ' V5's record cards (049) on a department: the card's lookup row comes from V5's local cache (045
 ' LocalDatabase, the rows its sync brings from the data server), and a changed card that the
 ' console moves away from asks whether to save, and on Yes sends the record to V5's data service
-' (here the data server's stand-in, StandInServer).
+' (here the data server's stand-in, StandInServer). The debtor picker's list reads the same cache.
 <Collection("LocalDatabase")>
 Public Class V5CardTests
     Implements IDisposable
@@ -69,6 +69,41 @@ Public Class V5CardTests
         Dim Row = Assert.IsType(Of LKDepartmentViewModel)(Card.LKViewModel)
         Assert.Equal("Strings", Row.DepartmentDsc)
         Assert.Equal(Strings.Department, Card.ID)
+    End Function
+
+    ''' <summary>
+    ''' The debtor picker's list (LKDebtorViewModelCollection.vmFilteredLK, as winAddPupilToActivity
+    ''' binds it) with more debtors matching the typed account number than LookupTakeNo: it lists the
+    ''' first by name, though the cache reads "de Souza" after "Young".
+    ''' </summary>
+    <Fact>
+    Public Async Function DebtorListShowsTheFirstDebtorsByName() As Task
+        Dim Names = {"Adams", "Young", "de Souza"}
+        Using Contacts As New ContactProxy, Debtors As New DebtorProxy
+            For i = 0 To Names.Length - 1
+                Dim ID = Guid.NewGuid
+                Assert.True((Await Contacts.UpdateContactToSyncAsync(True, New syncContactModel With {.ContactID = ID, .Individual = True, .ContactName = "Sam " & Names(i), .Title = "", .FirstName = "Sam", .MiddleName = "", .LastName = Names(i), .KnownAs = "",
+                    .Email = "", .WorkEmail = "", .WebSiteURL = "", .LandLine1 = "", .LandLine2 = "", .Mobile1 = "", .Mobile2 = "", .AddressLine1 = "", .AddressLine2 = "", .Town = "", .County = "", .PostCode = "", .CountryCode = "", .Notes = "", .Tags = ""})).Success)
+                Assert.True((Await Debtors.UpdateDebtorToSyncAsync(True, New syncDebtorModel With {.Debtor = ID, .AccountNo = "H00" & (i + 1), .DebtorStatus = "A", .DebtAllowanceNotes = "", .DDSortCode = "", .DDAccountNo = "", .DDAccountName = "", .DDRef = ""})).Success)
+            Next
+        End Using
+        Dim TakeNo = EnsembleViewModel.LookupTakeNo
+        EnsembleViewModel.LookupTakeNo = 2
+        Try
+            Dim List As New LKDebtorViewModelCollection With {.LKFilter = "H00"}
+
+            ' The first read starts the load; the list shows once it is loaded.
+            Dim Shown = List.vmFilteredLK
+            Dim Deadline = Date.Now.AddSeconds(30)
+            Do While Shown Is Nothing
+                Assert.True(Date.Now < Deadline, "The debtor list did not load")
+                Await Task.Delay(50)
+                Shown = List.vmFilteredLK
+            Loop
+            Assert.Equal({"Adams", "de Souza"}, Shown.Select(Function(x) x.LastName).ToArray())
+        Finally
+            EnsembleViewModel.LookupTakeNo = TakeNo
+        End Try
     End Function
 
     <Fact>
