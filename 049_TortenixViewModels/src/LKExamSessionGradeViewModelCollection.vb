@@ -60,21 +60,23 @@ Public Class LKExamSessionGradeViewModelCollection
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
         Dim oLKProxy As New ExamSessionGradeProxy
         Dim oLKReply As ServerLKModelListReplyContext(Of LKExamSessionGradeModel) = Await oLKProxy.ExamSessionGradeLookupAsync(Predicate, UseMaster)
+        ' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+        Dim LoadedList As New ObservableCollection(Of LKExamSessionGradeViewModel)
         If Not oLKReply.Success Then
             ' A failed reply still leaves an empty, non-null list, so later reads do not start
             ' another load.
-            vmLK = New ObservableCollection(Of LKExamSessionGradeViewModel)
+            vmLK = LoadedList
         Else
-            vmLK = New ObservableCollection(Of LKExamSessionGradeViewModel)
             For Each oLKModel As LKExamSessionGradeModel In oLKReply.ModelList
                 Dim oLKVM As New LKExamSessionGradeViewModel
                 oLKVM.LKExamSessionGradeModel = oLKModel
                 oLKVM.ParentCollection = Me
-                vmLK.Add(oLKVM)
+                LoadedList.Add(oLKVM)
             Next
+            vmLK = LoadedList
         End If
         RaisePropertyChanged("vmFilteredLK")
-        If vmLK.Count > 0 Then SetSelected(-1)
+        If LoadedList.Count > 0 Then SetSelected(-1)
         Return oLKReply
     End Function
     Private Sub ListChanged(sender As Object, e As EventArgs)
@@ -93,11 +95,14 @@ Public Class LKExamSessionGradeViewModelCollection
         End Set
     End Property
     Public Sub SetSelected(Index As Integer)
+        ' A filter change during a load leaves no list to select from.
+        Dim Items = vmFilteredLK
+        If Items Is Nothing Then Return
         If Index = -1 Then
-            Me.CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem And Not x.Archive).FirstOrDefault
+            Me.CurrentLKModel = Items.Where(Function(x) x.ShowItem And Not x.Archive).FirstOrDefault
         Else
             ' Index counts positions in the filtered, limited list, not in vmLK.
-            Me.CurrentLKModel = vmFilteredLK(Index)
+            Me.CurrentLKModel = Items(Index)
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
