@@ -69,12 +69,15 @@ Public Class LKHireAssignmentViewModelCollection
     End Sub
 
     Public Sub SetSelected(Index As Integer)
+        ' A filter change during a load leaves no list to select from.
+        Dim Items = vmFilteredLK
+        If Items Is Nothing Then Return
         If Index = -1 Then
             ' -1 selects the first shown, non-archived entry.
-            CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
+            CurrentLKModel = Items.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
         Else
             ' An index outside the filtered list selects Nothing.
-            CurrentLKModel = vmFilteredLK.ElementAtOrDefault(Index)
+            CurrentLKModel = Items.ElementAtOrDefault(Index)
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
@@ -105,19 +108,21 @@ Public Class LKHireAssignmentViewModelCollection
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim m_bllProxy As New Tortenix.DataProxy.HireAssignmentProxy
         Dim m_repCONCmessage = Await m_bllProxy.HireAssignmentLookupAsync(Predicate, UseMaster)
+        ' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+        Dim LoadedList As New ObservableCollection(Of LKHireAssignmentViewModel)
         If m_repCONCmessage.Success = False Then
             ' A failed reply still leaves an empty list, so vmFilteredLK does not start another
             ' load.
-            vmLK = New ObservableCollection(Of LKHireAssignmentViewModel)
+            vmLK = LoadedList
         Else
-            vmLK = New ObservableCollection(Of LKHireAssignmentViewModel)
             For Each _tDSP As LKHireAssignmentModel In m_repCONCmessage.ModelList
                 Dim m_vmLKDSP As New LKHireAssignmentViewModel With {.LKHireAssignmentModel = _tDSP, .ParentCollection = Me}
-                vmLK.Add(m_vmLKDSP)
+                LoadedList.Add(m_vmLKDSP)
             Next
+            vmLK = LoadedList
         End If
         RaisePropertyChanged("vmFilteredLK")
-        If vmLK.Count > 0 Then
+        If LoadedList.Count > 0 Then
             SetSelected(-1)
         End If
         Return m_repCONCmessage
