@@ -9,21 +9,23 @@ Public Class LKHireViewModelCollection
 
         vPrx = New Tortenix.DataProxy.HireProxy
         vRep = Await vPrx.HireLookupAsync(Predicate, UseMaster)
+        ' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+        Dim LoadedList As New ObjectModel.ObservableCollection(Of LKHireViewModel)
         If Not vRep.Success Then
             ' A failed load still leaves an empty list rather than Nothing, so reading
             ' vmFilteredLK does not start another load.
-            vmLK = New ObjectModel.ObservableCollection(Of LKHireViewModel)
+            vmLK = LoadedList
         Else
-            vmLK = New ObjectModel.ObservableCollection(Of LKHireViewModel)
             For Each x In vRep.ModelList
                 y = New LKHireViewModel
                 y.LKHireModel = x
                 y.ParentCollection = Me
-                vmLK.Add(y)
+                LoadedList.Add(y)
             Next
+            vmLK = LoadedList
         End If
         RaisePropertyChanged("vmFilteredLK")
-        If vmLK.Count > 0 Then
+        If LoadedList.Count > 0 Then
             ' -1 selects the first shown item that is not archived.
             SetSelected(-1)
         End If
@@ -64,11 +66,14 @@ Public Class LKHireViewModelCollection
     End Sub
 
     Public Sub SetSelected(Index As Integer)
+        ' A filter change during a load leaves no list to select from.
+        Dim Items = vmFilteredLK
+        If Items Is Nothing Then Return
         If Index = -1 Then
-            CurrentLKModel = (From x In vmFilteredLK Where x.ShowItem And Not x.Archive).FirstOrDefault
+            CurrentLKModel = (From x In Items Where x.ShowItem And Not x.Archive).FirstOrDefault
         Else
             ' An index out of range selects Nothing.
-            CurrentLKModel = vmFilteredLK.ElementAtOrDefault(Index)
+            CurrentLKModel = Items.ElementAtOrDefault(Index)
         End If
     End Sub
 
