@@ -86,10 +86,13 @@ Public Class LKIssueEventAttachmentViewModelCollection
   Public Sub SetSelected(ByVal Index As Integer)
     ' Index -1 picks the first item that is shown and not archived; any other index that is out
     ' of range gives Nothing.
+    ' A filter change during a load leaves no list to select from.
+    Dim Items = vmFilteredLK
+    If Items Is Nothing Then Return
     If Index = -1 Then
-      CurrentLKModel = (From LK In vmFilteredLK Where LK.ShowItem And Not LK.Archive).FirstOrDefault
+      CurrentLKModel = (From LK In Items Where LK.ShowItem And Not LK.Archive).FirstOrDefault
     Else
-      CurrentLKModel = vmFilteredLK.ElementAtOrDefault(Index)
+      CurrentLKModel = Items.ElementAtOrDefault(Index)
     End If
 
   End Sub
@@ -109,20 +112,22 @@ Public Class LKIssueEventAttachmentViewModelCollection
   Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMaster As Boolean = False) As Task(Of ServerReplyContext)
     Dim proxy As New DataProxy.IssueEventAttachmentProxy
     Dim LKReply = Await proxy.IssueEventAttachmentLookupAsync(Predicate, UseMaster)
+    ' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+    Dim LoadedList As New ObservableCollection(Of LKIssueEventAttachmentViewModel)
     If Not LKReply.Success Then
       ' A failed reply still leaves an empty collection rather than Nothing, so vmFilteredLK
       ' does not start another load; the failure is passed back in the returned reply.
-      vmLK = New ObservableCollection(Of LKIssueEventAttachmentViewModel)
+      vmLK = LoadedList
     Else
-      vmLK = New ObservableCollection(Of LKIssueEventAttachmentViewModel)
       For Each LKM In LKReply.ModelList
-        vmLK.Add(New LKIssueEventAttachmentViewModel With {.LKIssueEventAttachmentModel = LKM, .ParentCollection = Me})
+        LoadedList.Add(New LKIssueEventAttachmentViewModel With {.LKIssueEventAttachmentModel = LKM, .ParentCollection = Me})
       Next
+      vmLK = LoadedList
     End If
     ' Raised before SetSelected so bindings see the new list before the current item changes.
     RaisePropertyChanged("vmFilteredLK")
     ' SetSelected runs only when at least one item was loaded.
-    If vmLK.Count > 0 Then
+    If LoadedList.Count > 0 Then
       SetSelected(-1)
     End If
     Return LKReply
