@@ -78,10 +78,13 @@ Public Class LKIssueEventViewModelCollection
 	End Sub
 
 	Public Sub SetSelected(Index As Integer)
+		' A filter change during a load leaves no list to select from.
+		Dim Items = vmFilteredLK
+		If Items Is Nothing Then Return
 		If Index = -1 Then
-			Me.CurrentLKModel = Me.vmFilteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
+			Me.CurrentLKModel = Items.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
 		Else
-			CurrentLKModel = vmFilteredLK(Index)
+			CurrentLKModel = Items(Index)
 		End If
 	End Sub
 
@@ -99,24 +102,26 @@ Public Class LKIssueEventViewModelCollection
 	Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
 		Dim proxy As New IssueEventProxy
 		Dim ReplyContext As ServerLKModelListReplyContext(Of Models.LKIssueEventModel) = Await proxy.IssueEventLookupAsync(Predicate, UseMaster)
+		' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+		Dim LoadedList As New ObservableCollection(Of ViewModels.LKIssueEventViewModel)
 		If Not ReplyContext.Success Then
 			' An empty collection still counts as loaded, so the getter won't retry until the
 			' filter changes.
-			vmLK = New ObservableCollection(Of ViewModels.LKIssueEventViewModel)
+			vmLK = LoadedList
 		Else
-			vmLK = New ObservableCollection(Of ViewModels.LKIssueEventViewModel)
 			For Each LKIssueEventModel As Models.LKIssueEventModel In ReplyContext.ModelList
 				Dim vm As New ViewModels.LKIssueEventViewModel With {
 				.LKIssueEventModel = LKIssueEventModel
 			}
 				vm.ParentCollection = Me
-				vmLK.Add(vm)
+				LoadedList.Add(vm)
 			Next
+			vmLK = LoadedList
 		End If
 
 		RaisePropertyChanged("vmFilteredLK")
 
-		If vmLK.Count > 0 Then
+		If LoadedList.Count > 0 Then
 			SetSelected(-1)
 		End If
 
