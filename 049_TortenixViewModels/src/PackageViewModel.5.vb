@@ -759,7 +759,7 @@ Partial Public Class PackageViewModel
     Public ReadOnly Property AcademicYear_DefaultSessions As Byte
         Get
             ' With no year lookup the Byte result is 0.
-            Return If(Bootstrapper.isDesignMode, 1, AcademicYear_AcademicYearLK?.DefaultSessions)
+            Return If(Bootstrapper.isDesignMode, 1, If(AcademicYear_AcademicYearLK?.DefaultSessions, 0))
         End Get
     End Property
     Public ReadOnly Property AcademicYear_DefaultSessions_Label As String
