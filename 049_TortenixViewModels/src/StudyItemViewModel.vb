@@ -1026,10 +1026,9 @@ Partial Public Class StudyItemViewModel
         If Me.LookupsLoaded Then Return True
         Me.LookupsLoaded = True
         Dim StudyProxy As New StudyProxy
-        ' ConfigureAwait(False) lets the rest of this method continue off the caller's context.
-        ' The lookup assignments and change notifications below may then be raised from a
-        ' thread-pool thread.
-        Dim StudyFetch As ServerLKModelListReplyContext(Of LKStudyModel) = Await StudyProxy.StudyLookupAsync("", False).ConfigureAwait(False)
+        ' Without ConfigureAwait the rest of this method, including the lookup assignments and
+        ' change notifications, resumes on the caller's synchronization context.
+        Dim StudyFetch As ServerLKModelListReplyContext(Of LKStudyModel) = Await StudyProxy.StudyLookupAsync("", False)
         Dim StudyVMList As New System.Collections.Generic.List(Of LKStudyViewModel)
         ' On failure the list is replaced with an empty one rather than left as Nothing, so
         ' AvailableStudyLK returns an empty list.
@@ -1050,7 +1049,7 @@ Partial Public Class StudyItemViewModel
         Me.RaisePropertyChanged("Study_DisplayName")
 
         Dim LedgerCodeProxy As New LedgerCodeProxy
-        Dim LedgerCodeFetch As ServerLKModelListReplyContext(Of LKLedgerCodeModel) = Await LedgerCodeProxy.LedgerCodeLookupAsync("", False).ConfigureAwait(False)
+        Dim LedgerCodeFetch As ServerLKModelListReplyContext(Of LKLedgerCodeModel) = Await LedgerCodeProxy.LedgerCodeLookupAsync("", False)
         Dim LedgerCodeVMList As New System.Collections.Generic.List(Of LKLedgerCodeViewModel)
         If LedgerCodeFetch.Success Then
             For Each Item As LKLedgerCodeModel In LedgerCodeFetch.ModelList

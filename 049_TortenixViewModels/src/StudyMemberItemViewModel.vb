@@ -3077,9 +3077,9 @@ Public Class StudyMemberItemViewModel
             ' the load.
             LookupsLoaded = True
             Dim Proxy As New StudyItemProxy
-            ' Because of ConfigureAwait(False), the code after this await, including the
-            ' PropertyChanged calls, may run on a thread-pool thread.
-            Dim Reply = Await Proxy.StudyItemLookupAsync("").ConfigureAwait(False)
+            ' Without ConfigureAwait the code after this await, including the PropertyChanged
+            ' calls, resumes on the caller's synchronization context.
+            Dim Reply = Await Proxy.StudyItemLookupAsync("")
             Dim LKList As New List(Of LKStudyItemViewModel)
             If Reply.Success Then
                 For Each rec In Reply.ModelList
