@@ -40,10 +40,10 @@ Partial Public Class TeacherContractYearViewModel
             Dim oldValue = ItemModel.Week5Hours
 
             With ItemModel
-                ' Change notification is raised only when ChangePropertyValue reports a change.
-                ' The steps below run on every set, even when the new value equals the current
-                ' one.
-                If ChangePropertyValue(ItemModel.Week5Hours, value, "Week5Hours") Then RaisePropertyChanged("Week5Hours")
+                ' Change notification and the steps below run only when ChangePropertyValue
+                ' reports a change, so a set to the current value flags nothing.
+                If Not ChangePropertyValue(ItemModel.Week5Hours, value, "Week5Hours") Then Exit Property
+                RaisePropertyChanged("Week5Hours")
 
                 ' Three modified flags are raised on a set: the item model here, the parent
                 ' collection when attached, and this view model's Modified below.
@@ -133,7 +133,8 @@ Partial Public Class TeacherContractYearViewModel
             Dim oldValue = ItemModel.Week6Hours
 
             With ItemModel
-                If ChangePropertyValue(ItemModel.Week6Hours, value, "Week6Hours") Then RaisePropertyChanged("Week6Hours")
+                If Not ChangePropertyValue(ItemModel.Week6Hours, value, "Week6Hours") Then Exit Property
+                RaisePropertyChanged("Week6Hours")
 
                 .MarkAsModified()
 
@@ -211,7 +212,8 @@ Partial Public Class TeacherContractYearViewModel
             Dim oldValue = ItemModel.Week7Hours
 
             With ItemModel
-                If ChangePropertyValue(ItemModel.Week7Hours, value, "Week7Hours") Then RaisePropertyChanged("Week7Hours")
+                If Not ChangePropertyValue(ItemModel.Week7Hours, value, "Week7Hours") Then Exit Property
+                RaisePropertyChanged("Week7Hours")
 
                 .MarkAsModified()
 
@@ -289,7 +291,8 @@ Partial Public Class TeacherContractYearViewModel
             Dim oldValue = ItemModel.Week8Hours
 
             With ItemModel
-                If ChangePropertyValue(ItemModel.Week8Hours, value, "Week8Hours") Then RaisePropertyChanged("Week8Hours")
+                If Not ChangePropertyValue(ItemModel.Week8Hours, value, "Week8Hours") Then Exit Property
+                RaisePropertyChanged("Week8Hours")
 
                 .MarkAsModified()
 
@@ -367,7 +370,8 @@ Partial Public Class TeacherContractYearViewModel
             Dim oldValue = ItemModel.Week9Hours
 
             With ItemModel
-                If ChangePropertyValue(ItemModel.Week9Hours, value, "Week9Hours") Then RaisePropertyChanged("Week9Hours")
+                If Not ChangePropertyValue(ItemModel.Week9Hours, value, "Week9Hours") Then Exit Property
+                RaisePropertyChanged("Week9Hours")
 
                 .MarkAsModified()
 
@@ -445,7 +449,8 @@ Partial Public Class TeacherContractYearViewModel
             Dim oldValue = ItemModel.Week10Hours
 
             With ItemModel
-                If ChangePropertyValue(ItemModel.Week10Hours, value, "Week10Hours") Then RaisePropertyChanged("Week10Hours")
+                If Not ChangePropertyValue(ItemModel.Week10Hours, value, "Week10Hours") Then Exit Property
+                RaisePropertyChanged("Week10Hours")
 
                 .MarkAsModified()
 
@@ -523,7 +528,8 @@ Partial Public Class TeacherContractYearViewModel
             Dim oldValue = ItemModel.Week11Hours
 
             With ItemModel
-                If ChangePropertyValue(ItemModel.Week11Hours, value, "Week11Hours") Then RaisePropertyChanged("Week11Hours")
+                If Not ChangePropertyValue(ItemModel.Week11Hours, value, "Week11Hours") Then Exit Property
+                RaisePropertyChanged("Week11Hours")
 
                 .MarkAsModified()
 
@@ -601,7 +607,8 @@ Partial Public Class TeacherContractYearViewModel
             Dim oldValue = ItemModel.Week12Hours
 
             With ItemModel
-                If ChangePropertyValue(ItemModel.Week12Hours, value, "Week12Hours") Then RaisePropertyChanged("Week12Hours")
+                If Not ChangePropertyValue(ItemModel.Week12Hours, value, "Week12Hours") Then Exit Property
+                RaisePropertyChanged("Week12Hours")
 
                 .MarkAsModified()
 
@@ -679,7 +686,8 @@ Partial Public Class TeacherContractYearViewModel
             Dim oldValue = ItemModel.Week13Hours
 
             With ItemModel
-                If ChangePropertyValue(ItemModel.Week13Hours, value, "Week13Hours") Then RaisePropertyChanged("Week13Hours")
+                If Not ChangePropertyValue(ItemModel.Week13Hours, value, "Week13Hours") Then Exit Property
+                RaisePropertyChanged("Week13Hours")
 
                 .MarkAsModified()
 
@@ -757,7 +765,8 @@ Partial Public Class TeacherContractYearViewModel
             Dim oldValue = ItemModel.Week14Hours
 
             With ItemModel
-                If ChangePropertyValue(ItemModel.Week14Hours, value, "Week14Hours") Then RaisePropertyChanged("Week14Hours")
+                If Not ChangePropertyValue(ItemModel.Week14Hours, value, "Week14Hours") Then Exit Property
+                RaisePropertyChanged("Week14Hours")
 
                 .MarkAsModified()
 
@@ -835,7 +844,8 @@ Partial Public Class TeacherContractYearViewModel
             Dim oldValue = ItemModel.Week15Hours
 
             With ItemModel
-                If ChangePropertyValue(ItemModel.Week15Hours, value, "Week15Hours") Then RaisePropertyChanged("Week15Hours")
+                If Not ChangePropertyValue(ItemModel.Week15Hours, value, "Week15Hours") Then Exit Property
+                RaisePropertyChanged("Week15Hours")
 
                 .MarkAsModified()
 
@@ -913,7 +923,8 @@ Partial Public Class TeacherContractYearViewModel
             Dim oldValue = ItemModel.Week16Hours
 
             With ItemModel
-                If ChangePropertyValue(ItemModel.Week16Hours, value, "Week16Hours") Then RaisePropertyChanged("Week16Hours")
+                If Not ChangePropertyValue(ItemModel.Week16Hours, value, "Week16Hours") Then Exit Property
+                RaisePropertyChanged("Week16Hours")
 
                 .MarkAsModified()
 

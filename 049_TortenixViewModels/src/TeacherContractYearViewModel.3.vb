@@ -50,17 +50,19 @@ Partial Public Class TeacherContractYearViewModel
         ' The value is a Byte, so callers must convert before assigning. With Option Strict,
         ' CByte(300) throws an OverflowException and the setter is never entered.
         ' PropertyChanged is raised only when ChangePropertyValue returns True.
-        If ChangePropertyValue(ItemModel.Week17Hours, value, "Week17Hours") Then RaisePropertyChanged("Week17Hours")
-        ' This and the next three steps run whether or not the value changed. Assigning the
-        ' current value again still flags the item, its collection and this view model as
-        ' modified, and still records a change.
-        ItemModel.MarkAsModified()
-        ' The parent collection is flagged only while this item is attached. A detached item
-        ' carries only its own flag.
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        ' The new value is already in ItemModel here, so only the old one is passed.
-        PropertyModified(Of Byte)("Week17Hours", oldValue, True)
+        If ChangePropertyValue(ItemModel.Week17Hours, value, "Week17Hours") Then
+            RaisePropertyChanged("Week17Hours")
+            ' This and the next three steps run only when the value changed. Assigning the
+            ' current value again leaves the item, its collection and this view model as they
+            ' were, and records no change.
+            ItemModel.MarkAsModified()
+            ' The parent collection is flagged only while this item is attached. A detached item
+            ' carries only its own flag.
+            If Attached Then ParentCollection.Modified = True
+            Modified = True
+            ' The new value is already in ItemModel here, so only the old one is passed.
+            PropertyModified(Of Byte)("Week17Hours", oldValue, True)
+        End If
     End Set
 End Property
 
@@ -139,11 +141,13 @@ End Property
         ' ItemModel must be set. The old value is taken before the change so the record gets
         ' the prior hours.
         Dim oldValue = ItemModel.Week18Hours
-        If ChangePropertyValue(ItemModel.Week18Hours, value, "Week18Hours") Then RaisePropertyChanged("Week18Hours")
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified(Of Byte)("Week18Hours", oldValue, True)
+        If ChangePropertyValue(ItemModel.Week18Hours, value, "Week18Hours") Then
+            RaisePropertyChanged("Week18Hours")
+            ItemModel.MarkAsModified()
+            If Attached Then ParentCollection.Modified = True
+            Modified = True
+            PropertyModified(Of Byte)("Week18Hours", oldValue, True)
+        End If
     End Set
 End Property
 
@@ -213,11 +217,13 @@ End Property
         ' ItemModel must be set. The old value is taken before the change so the record gets
         ' the prior hours.
         Dim oldValue = ItemModel.Week19Hours
-        If ChangePropertyValue(ItemModel.Week19Hours, value, "Week19Hours") Then RaisePropertyChanged("Week19Hours")
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified(Of Byte)("Week19Hours", oldValue, True)
+        If ChangePropertyValue(ItemModel.Week19Hours, value, "Week19Hours") Then
+            RaisePropertyChanged("Week19Hours")
+            ItemModel.MarkAsModified()
+            If Attached Then ParentCollection.Modified = True
+            Modified = True
+            PropertyModified(Of Byte)("Week19Hours", oldValue, True)
+        End If
     End Set
 End Property
 
@@ -287,11 +293,13 @@ End Property
         ' ItemModel must be set. The old value is taken before the change so the record gets
         ' the prior hours.
         Dim oldValue = ItemModel.Week20Hours
-        If ChangePropertyValue(ItemModel.Week20Hours, value, "Week20Hours") Then RaisePropertyChanged("Week20Hours")
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified(Of Byte)("Week20Hours", oldValue, True)
+        If ChangePropertyValue(ItemModel.Week20Hours, value, "Week20Hours") Then
+            RaisePropertyChanged("Week20Hours")
+            ItemModel.MarkAsModified()
+            If Attached Then ParentCollection.Modified = True
+            Modified = True
+            PropertyModified(Of Byte)("Week20Hours", oldValue, True)
+        End If
     End Set
 End Property
 
@@ -361,11 +369,13 @@ End Property
         ' ItemModel must be set. The old value is taken before the change so the record gets
         ' the prior hours.
         Dim oldValue = ItemModel.Week21Hours
-        If ChangePropertyValue(ItemModel.Week21Hours, value, "Week21Hours") Then RaisePropertyChanged("Week21Hours")
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified(Of Byte)("Week21Hours", oldValue, True)
+        If ChangePropertyValue(ItemModel.Week21Hours, value, "Week21Hours") Then
+            RaisePropertyChanged("Week21Hours")
+            ItemModel.MarkAsModified()
+            If Attached Then ParentCollection.Modified = True
+            Modified = True
+            PropertyModified(Of Byte)("Week21Hours", oldValue, True)
+        End If
     End Set
 End Property
 
@@ -435,11 +445,13 @@ End Property
         ' ItemModel must be set. The old value is taken before the change so the record gets
         ' the prior hours.
         Dim oldValue = ItemModel.Week22Hours
-        If ChangePropertyValue(ItemModel.Week22Hours, value, "Week22Hours") Then RaisePropertyChanged("Week22Hours")
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified(Of Byte)("Week22Hours", oldValue, True)
+        If ChangePropertyValue(ItemModel.Week22Hours, value, "Week22Hours") Then
+            RaisePropertyChanged("Week22Hours")
+            ItemModel.MarkAsModified()
+            If Attached Then ParentCollection.Modified = True
+            Modified = True
+            PropertyModified(Of Byte)("Week22Hours", oldValue, True)
+        End If
     End Set
 End Property
 
@@ -509,11 +521,13 @@ End Property
         ' ItemModel must be set. The old value is taken before the change so the record gets
         ' the prior hours.
         Dim oldValue = ItemModel.Week23Hours
-        If ChangePropertyValue(ItemModel.Week23Hours, value, "Week23Hours") Then RaisePropertyChanged("Week23Hours")
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified(Of Byte)("Week23Hours", oldValue, True)
+        If ChangePropertyValue(ItemModel.Week23Hours, value, "Week23Hours") Then
+            RaisePropertyChanged("Week23Hours")
+            ItemModel.MarkAsModified()
+            If Attached Then ParentCollection.Modified = True
+            Modified = True
+            PropertyModified(Of Byte)("Week23Hours", oldValue, True)
+        End If
     End Set
 End Property
 
@@ -583,11 +597,13 @@ End Property
         ' ItemModel must be set. The old value is taken before the change so the record gets
         ' the prior hours.
         Dim oldValue = ItemModel.Week24Hours
-        If ChangePropertyValue(ItemModel.Week24Hours, value, "Week24Hours") Then RaisePropertyChanged("Week24Hours")
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified(Of Byte)("Week24Hours", oldValue, True)
+        If ChangePropertyValue(ItemModel.Week24Hours, value, "Week24Hours") Then
+            RaisePropertyChanged("Week24Hours")
+            ItemModel.MarkAsModified()
+            If Attached Then ParentCollection.Modified = True
+            Modified = True
+            PropertyModified(Of Byte)("Week24Hours", oldValue, True)
+        End If
     End Set
 End Property
 
@@ -657,11 +673,13 @@ End Property
         ' ItemModel must be set. The old value is taken before the change so the record gets
         ' the prior hours.
         Dim oldValue = ItemModel.Week25Hours
-        If ChangePropertyValue(ItemModel.Week25Hours, value, "Week25Hours") Then RaisePropertyChanged("Week25Hours")
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified(Of Byte)("Week25Hours", oldValue, True)
+        If ChangePropertyValue(ItemModel.Week25Hours, value, "Week25Hours") Then
+            RaisePropertyChanged("Week25Hours")
+            ItemModel.MarkAsModified()
+            If Attached Then ParentCollection.Modified = True
+            Modified = True
+            PropertyModified(Of Byte)("Week25Hours", oldValue, True)
+        End If
     End Set
 End Property
 
@@ -731,11 +749,13 @@ End Property
         ' ItemModel must be set. The old value is taken before the change so the record gets
         ' the prior hours.
         Dim oldValue = ItemModel.Week26Hours
-        If ChangePropertyValue(ItemModel.Week26Hours, value, "Week26Hours") Then RaisePropertyChanged("Week26Hours")
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified(Of Byte)("Week26Hours", oldValue, True)
+        If ChangePropertyValue(ItemModel.Week26Hours, value, "Week26Hours") Then
+            RaisePropertyChanged("Week26Hours")
+            ItemModel.MarkAsModified()
+            If Attached Then ParentCollection.Modified = True
+            Modified = True
+            PropertyModified(Of Byte)("Week26Hours", oldValue, True)
+        End If
     End Set
 End Property
 
@@ -805,11 +825,13 @@ End Property
         ' ItemModel must be set. The old value is taken before the change so the record gets
         ' the prior hours.
         Dim oldValue = ItemModel.Week27Hours
-        If ChangePropertyValue(ItemModel.Week27Hours, value, "Week27Hours") Then RaisePropertyChanged("Week27Hours")
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified(Of Byte)("Week27Hours", oldValue, True)
+        If ChangePropertyValue(ItemModel.Week27Hours, value, "Week27Hours") Then
+            RaisePropertyChanged("Week27Hours")
+            ItemModel.MarkAsModified()
+            If Attached Then ParentCollection.Modified = True
+            Modified = True
+            PropertyModified(Of Byte)("Week27Hours", oldValue, True)
+        End If
     End Set
 End Property
 
@@ -879,11 +901,13 @@ End Property
         ' ItemModel must be set. The old value is taken before the change so the record gets
         ' the prior hours.
         Dim oldValue = ItemModel.Week28Hours
-        If ChangePropertyValue(ItemModel.Week28Hours, value, "Week28Hours") Then RaisePropertyChanged("Week28Hours")
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified(Of Byte)("Week28Hours", oldValue, True)
+        If ChangePropertyValue(ItemModel.Week28Hours, value, "Week28Hours") Then
+            RaisePropertyChanged("Week28Hours")
+            ItemModel.MarkAsModified()
+            If Attached Then ParentCollection.Modified = True
+            Modified = True
+            PropertyModified(Of Byte)("Week28Hours", oldValue, True)
+        End If
     End Set
 End Property
 

@@ -41,18 +41,18 @@ Partial Public Class TeacherContractYearViewModel
                 ' refresh.
                 If MyBase.ChangePropertyValue(ItemModel.Week29Hours, value, nameOfProperty) Then
                   MyBase.RaisePropertyChanged(nameOfProperty)
+                  ' This line and the three below run only when ChangePropertyValue returned
+                  ' True. Assigning the value already held leaves the record, its list and this
+                  ' view model as they were.
+                  ItemModel.MarkAsModified()
+                ' The list is flagged only while this item is Attached. A detached item changes
+                ' only its own flags.
+                If Attached Then ParentCollection.Modified = True
+                  Me.Modified = True
+                  ' This is called last, after every modified flag is set, so anything it sets
+                  ' off sees the record already marked as changed.
+                  MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
                   End If
-                ' This line and the three below run even when ChangePropertyValue returned
-                ' False. Assigning the value already held still marks the record, its list and
-                ' this view model as modified.
-                ItemModel.MarkAsModified()
-              ' The list is flagged only while this item is Attached. A detached item changes
-              ' only its own flags.
-              If Attached Then ParentCollection.Modified = True
-                Me.Modified = True
-                ' This is called last, after every modified flag is set, so anything it sets
-                ' off sees the record already marked as changed.
-                MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
         End Set
     End Property
     ReadOnly Property Week29Hours_Label As String
@@ -114,13 +114,13 @@ Partial Public Class TeacherContractYearViewModel
                 Dim oldValue = ItemModel.Week30Hours, nameOfProperty = "Week30Hours"
                 If MyBase.ChangePropertyValue(ItemModel.Week30Hours, value, nameOfProperty) Then
                   MyBase.RaisePropertyChanged(nameOfProperty)
+                  ' This runs only when the value changed, so reassigning the same hours leaves
+                  ' the record unflagged.
+                  ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                  Me.Modified = True
+                  MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
                   End If
-                ' This runs whether or not the value changed, so reassigning the same hours
-                ' still flags the record.
-                ItemModel.MarkAsModified()
-              If Attached Then ParentCollection.Modified = True
-                Me.Modified = True
-                MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
         End Set
     End Property
     ReadOnly Property Week30Hours_Label As String
@@ -173,13 +173,13 @@ Partial Public Class TeacherContractYearViewModel
                 Dim oldValue = ItemModel.Week31Hours, nameOfProperty = "Week31Hours"
                 If MyBase.ChangePropertyValue(ItemModel.Week31Hours, value, nameOfProperty) Then
                   MyBase.RaisePropertyChanged(nameOfProperty)
+                  ' Flags are set only when ChangePropertyValue reports a change.
+                  ItemModel.MarkAsModified()
+                ' The parent list is marked only while this item is attached to it.
+                If Attached Then ParentCollection.Modified = True
+                  Me.Modified = True
+                  MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
                   End If
-                ' Flags are set even when ChangePropertyValue reports no change.
-                ItemModel.MarkAsModified()
-              ' The parent list is marked only while this item is attached to it.
-              If Attached Then ParentCollection.Modified = True
-                Me.Modified = True
-                MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
         End Set
     End Property
     ReadOnly Property Week31Hours_Label As String
@@ -232,12 +232,12 @@ Partial Public Class TeacherContractYearViewModel
                 Dim oldValue = ItemModel.Week32Hours, nameOfProperty = "Week32Hours"
                 If MyBase.ChangePropertyValue(ItemModel.Week32Hours, value, nameOfProperty) Then
                   MyBase.RaisePropertyChanged(nameOfProperty)
+                  ' Like RaisePropertyChanged above, this runs only when the value changed.
+                  ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                  Me.Modified = True
+                  MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
                   End If
-                ' This is unconditional, unlike the RaisePropertyChanged call above it.
-                ItemModel.MarkAsModified()
-              If Attached Then ParentCollection.Modified = True
-                Me.Modified = True
-                MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
         End Set
     End Property
     ReadOnly Property Week32Hours_Label As String
@@ -289,13 +289,13 @@ Partial Public Class TeacherContractYearViewModel
                 Dim oldValue = ItemModel.Week33Hours, nameOfProperty = "Week33Hours"
                 If MyBase.ChangePropertyValue(ItemModel.Week33Hours, value, nameOfProperty) Then
                   MyBase.RaisePropertyChanged(nameOfProperty)
+                  ' The record, list and view model are flagged only after an assignment that
+                  ' changes the value.
+                  ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                  Me.Modified = True
+                  MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
                   End If
-                ' The record, list and view model are all flagged after every assignment,
-                ' changed or not.
-                ItemModel.MarkAsModified()
-              If Attached Then ParentCollection.Modified = True
-                Me.Modified = True
-                MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
         End Set
     End Property
     ReadOnly Property Week33Hours_Label As String
@@ -347,12 +347,12 @@ Partial Public Class TeacherContractYearViewModel
                 Dim oldValue = ItemModel.Week34Hours, nameOfProperty = "Week34Hours"
                 If MyBase.ChangePropertyValue(ItemModel.Week34Hours, value, nameOfProperty) Then
                   MyBase.RaisePropertyChanged(nameOfProperty)
+                  ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                  Me.Modified = True
+                  ' The value passed here is the one read before ChangePropertyValue ran.
+                  MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
                   End If
-                ItemModel.MarkAsModified()
-              If Attached Then ParentCollection.Modified = True
-                Me.Modified = True
-                ' The value passed here is the one read before ChangePropertyValue ran.
-                MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
         End Set
     End Property
     ReadOnly Property Week34Hours_Label As String
@@ -405,12 +405,12 @@ Partial Public Class TeacherContractYearViewModel
                 Dim oldValue = ItemModel.Week35Hours, nameOfProperty = "Week35Hours"
                 If MyBase.ChangePropertyValue(ItemModel.Week35Hours, value, nameOfProperty) Then
                   MyBase.RaisePropertyChanged(nameOfProperty)
+                  ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                  Me.Modified = True
+                  ' Report the edit with the pre-change value, after all modified flags are set.
+                  MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
                   End If
-                ItemModel.MarkAsModified()
-              If Attached Then ParentCollection.Modified = True
-                Me.Modified = True
-                ' Report the edit with the pre-change value, after all modified flags are set.
-                MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
         End Set
     End Property
     ReadOnly Property Week35Hours_Label As String
@@ -463,12 +463,12 @@ Partial Public Class TeacherContractYearViewModel
                 Dim oldValue = ItemModel.Week36Hours, nameOfProperty = "Week36Hours"
                 If MyBase.ChangePropertyValue(ItemModel.Week36Hours, value, nameOfProperty) Then
                   MyBase.RaisePropertyChanged(nameOfProperty)
+                  ' This does not run when the new value equals the old one.
+                  ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                  Me.Modified = True
+                  MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
                   End If
-                ' This still runs when the new value equals the old one.
-                ItemModel.MarkAsModified()
-              If Attached Then ParentCollection.Modified = True
-                Me.Modified = True
-                MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
         End Set
     End Property
     ReadOnly Property Week36Hours_Label As String
@@ -521,12 +521,12 @@ Partial Public Class TeacherContractYearViewModel
                 Dim oldValue = ItemModel.Week37Hours, nameOfProperty = "Week37Hours"
                 If MyBase.ChangePropertyValue(ItemModel.Week37Hours, value, nameOfProperty) Then
                   MyBase.RaisePropertyChanged(nameOfProperty)
+                  ' The record is marked modified only when ChangePropertyValue reports a change.
+                  ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                  Me.Modified = True
+                  MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
                   End If
-                ' The record is marked modified regardless of ChangePropertyValue's result.
-                ItemModel.MarkAsModified()
-              If Attached Then ParentCollection.Modified = True
-                Me.Modified = True
-                MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
         End Set
     End Property
     ReadOnly Property Week37Hours_Label As String
@@ -579,12 +579,12 @@ Partial Public Class TeacherContractYearViewModel
                 Dim oldValue = ItemModel.Week38Hours, nameOfProperty = "Week38Hours"
                 If MyBase.ChangePropertyValue(ItemModel.Week38Hours, value, nameOfProperty) Then
                   MyBase.RaisePropertyChanged(nameOfProperty)
+                  ItemModel.MarkAsModified()
+                ' A detached item leaves its former list's flag untouched.
+                If Attached Then ParentCollection.Modified = True
+                  Me.Modified = True
+                  MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
                   End If
-                ItemModel.MarkAsModified()
-              ' A detached item leaves its former list's flag untouched.
-              If Attached Then ParentCollection.Modified = True
-                Me.Modified = True
-                MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
         End Set
     End Property
     ReadOnly Property Week38Hours_Label As String
@@ -636,12 +636,12 @@ Partial Public Class TeacherContractYearViewModel
                 Dim oldValue = ItemModel.Week39Hours, nameOfProperty = "Week39Hours"
                 If MyBase.ChangePropertyValue(ItemModel.Week39Hours, value, nameOfProperty) Then
                   MyBase.RaisePropertyChanged(nameOfProperty)
+                  ' Modified flags follow only a set that changes the value.
+                  ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                  Me.Modified = True
+                  MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
                   End If
-                ' Modified flags follow every set, even one that changes nothing.
-                ItemModel.MarkAsModified()
-              If Attached Then ParentCollection.Modified = True
-                Me.Modified = True
-                MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
         End Set
     End Property
     ReadOnly Property Week39Hours_Label As String
@@ -694,14 +694,14 @@ Partial Public Class TeacherContractYearViewModel
                 Dim oldValue = ItemModel.Week40Hours, nameOfProperty = "Week40Hours"
                 If MyBase.ChangePropertyValue(ItemModel.Week40Hours, value, nameOfProperty) Then
                   MyBase.RaisePropertyChanged(nameOfProperty)
+                  ' As in the other weeks, this and the flags below run only when the value changed.
+                  ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                  Me.Modified = True
+                  ' Pass the value captured before the change so the edit is reported with its
+                  ' prior hours.
+                  MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
                   End If
-                ' As in the other weeks, this and the flags below run on every assignment.
-                ItemModel.MarkAsModified()
-              If Attached Then ParentCollection.Modified = True
-                Me.Modified = True
-                ' Pass the value captured before the change so the edit is reported with its
-                ' prior hours.
-                MyBase.PropertyModified(Of Byte)(nameOfProperty, oldValue, True)
         End Set
     End Property
     ReadOnly Property Week40Hours_Label As String

@@ -42,21 +42,22 @@ Partial Public Class TeacherContractYearViewModel
             ' ChangePropertyValue is called, so PropertyModified receives the value held before
             ' this set.
             Dim OriginalValue = ItemModel.Week41Hours
-            ' PropertyChanged is raised only when ChangePropertyValue returns True. The lines
-            ' after it are not guarded, so MarkAsModified, both Modified flags and
-            ' PropertyModified run on every set, even a set to the same value. A Byte holds 0 to
-            ' 255, so a caller's larger number fails in its own conversion before this setter is
-            ' reached.
-            If ChangePropertyValue(ItemModel.Week41Hours, value, "Week41Hours") Then RaisePropertyChanged("Week41Hours")
-            ItemModel.MarkAsModified()
-            ' The parent collection is flagged only while this item is Attached; a detached item
-            ' records the change on itself alone.
-            If Attached Then ParentCollection.Modified = True
-            Modified = True
+            ' PropertyChanged is raised only when ChangePropertyValue returns True, and so are
+            ' MarkAsModified, both Modified flags and PropertyModified, so a set to the same
+            ' value flags nothing. A Byte holds 0 to 255, so a caller's larger number fails in its
+            ' own conversion before this setter is reached.
+            If ChangePropertyValue(ItemModel.Week41Hours, value, "Week41Hours") Then
+                RaisePropertyChanged("Week41Hours")
+                ItemModel.MarkAsModified()
+                ' The parent collection is flagged only while this item is Attached; a detached item
+                ' records the change on itself alone.
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
 
-            ' This runs last, after the item model, the collection and this view model are already
-            ' marked as modified.
-            PropertyModified("Week41Hours", OriginalValue, True)
+                ' This runs last, after the item model, the collection and this view model are already
+                ' marked as modified.
+                PropertyModified("Week41Hours", OriginalValue, True)
+            End If
         End Set
     End Property
 
@@ -130,12 +131,14 @@ Partial Public Class TeacherContractYearViewModel
             ' OriginalValue must be read before ChangePropertyValue so PropertyModified gets the
             ' value before this set.
             Dim OriginalValue = ItemModel.Week42Hours
-            If ChangePropertyValue(ItemModel.Week42Hours, value, "Week42Hours") Then RaisePropertyChanged("Week42Hours")
-            ItemModel.MarkAsModified()
-            If Attached Then ParentCollection.Modified = True
-            Modified = True
+            If ChangePropertyValue(ItemModel.Week42Hours, value, "Week42Hours") Then
+                RaisePropertyChanged("Week42Hours")
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
 
-            PropertyModified("Week42Hours", OriginalValue, True)
+                PropertyModified("Week42Hours", OriginalValue, True)
+            End If
         End Set
     End Property
 
@@ -200,12 +203,14 @@ Partial Public Class TeacherContractYearViewModel
             ' OriginalValue must be read before ChangePropertyValue so PropertyModified gets the
             ' value before this set.
             Dim OriginalValue = ItemModel.Week43Hours
-            If ChangePropertyValue(ItemModel.Week43Hours, value, "Week43Hours") Then RaisePropertyChanged("Week43Hours")
-            ItemModel.MarkAsModified()
-            If Attached Then ParentCollection.Modified = True
-            Modified = True
+            If ChangePropertyValue(ItemModel.Week43Hours, value, "Week43Hours") Then
+                RaisePropertyChanged("Week43Hours")
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
 
-            PropertyModified("Week43Hours", OriginalValue, True)
+                PropertyModified("Week43Hours", OriginalValue, True)
+            End If
         End Set
     End Property
 
@@ -270,12 +275,14 @@ Partial Public Class TeacherContractYearViewModel
             ' OriginalValue must be read before ChangePropertyValue so PropertyModified gets the
             ' value before this set.
             Dim OriginalValue = ItemModel.Week44Hours
-            If ChangePropertyValue(ItemModel.Week44Hours, value, "Week44Hours") Then RaisePropertyChanged("Week44Hours")
-            ItemModel.MarkAsModified()
-            If Attached Then ParentCollection.Modified = True
-            Modified = True
+            If ChangePropertyValue(ItemModel.Week44Hours, value, "Week44Hours") Then
+                RaisePropertyChanged("Week44Hours")
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
 
-            PropertyModified("Week44Hours", OriginalValue, True)
+                PropertyModified("Week44Hours", OriginalValue, True)
+            End If
         End Set
     End Property
 
@@ -340,12 +347,14 @@ Partial Public Class TeacherContractYearViewModel
             ' OriginalValue must be read before ChangePropertyValue so PropertyModified gets the
             ' value before this set.
             Dim OriginalValue = ItemModel.Week45Hours
-            If ChangePropertyValue(ItemModel.Week45Hours, value, "Week45Hours") Then RaisePropertyChanged("Week45Hours")
-            ItemModel.MarkAsModified()
-            If Attached Then ParentCollection.Modified = True
-            Modified = True
+            If ChangePropertyValue(ItemModel.Week45Hours, value, "Week45Hours") Then
+                RaisePropertyChanged("Week45Hours")
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
 
-            PropertyModified("Week45Hours", OriginalValue, True)
+                PropertyModified("Week45Hours", OriginalValue, True)
+            End If
         End Set
     End Property
 
@@ -410,12 +419,14 @@ Partial Public Class TeacherContractYearViewModel
             ' OriginalValue must be read before ChangePropertyValue so PropertyModified gets the
             ' value before this set.
             Dim OriginalValue = ItemModel.Week46Hours
-            If ChangePropertyValue(ItemModel.Week46Hours, value, "Week46Hours") Then RaisePropertyChanged("Week46Hours")
-            ItemModel.MarkAsModified()
-            If Attached Then ParentCollection.Modified = True
-            Modified = True
+            If ChangePropertyValue(ItemModel.Week46Hours, value, "Week46Hours") Then
+                RaisePropertyChanged("Week46Hours")
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
 
-            PropertyModified("Week46Hours", OriginalValue, True)
+                PropertyModified("Week46Hours", OriginalValue, True)
+            End If
         End Set
     End Property
 
@@ -480,12 +491,14 @@ Partial Public Class TeacherContractYearViewModel
             ' OriginalValue must be read before ChangePropertyValue so PropertyModified gets the
             ' value before this set.
             Dim OriginalValue = ItemModel.Week47Hours
-            If ChangePropertyValue(ItemModel.Week47Hours, value, "Week47Hours") Then RaisePropertyChanged("Week47Hours")
-            ItemModel.MarkAsModified()
-            If Attached Then ParentCollection.Modified = True
-            Modified = True
+            If ChangePropertyValue(ItemModel.Week47Hours, value, "Week47Hours") Then
+                RaisePropertyChanged("Week47Hours")
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
 
-            PropertyModified("Week47Hours", OriginalValue, True)
+                PropertyModified("Week47Hours", OriginalValue, True)
+            End If
         End Set
     End Property
 
@@ -550,12 +563,14 @@ Partial Public Class TeacherContractYearViewModel
             ' OriginalValue must be read before ChangePropertyValue so PropertyModified gets the
             ' value before this set.
             Dim OriginalValue = ItemModel.Week48Hours
-            If ChangePropertyValue(ItemModel.Week48Hours, value, "Week48Hours") Then RaisePropertyChanged("Week48Hours")
-            ItemModel.MarkAsModified()
-            If Attached Then ParentCollection.Modified = True
-            Modified = True
+            If ChangePropertyValue(ItemModel.Week48Hours, value, "Week48Hours") Then
+                RaisePropertyChanged("Week48Hours")
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
 
-            PropertyModified("Week48Hours", OriginalValue, True)
+                PropertyModified("Week48Hours", OriginalValue, True)
+            End If
         End Set
     End Property
 
@@ -620,12 +635,14 @@ Partial Public Class TeacherContractYearViewModel
             ' OriginalValue must be read before ChangePropertyValue so PropertyModified gets the
             ' value before this set.
             Dim OriginalValue = ItemModel.Week49Hours
-            If ChangePropertyValue(ItemModel.Week49Hours, value, "Week49Hours") Then RaisePropertyChanged("Week49Hours")
-            ItemModel.MarkAsModified()
-            If Attached Then ParentCollection.Modified = True
-            Modified = True
+            If ChangePropertyValue(ItemModel.Week49Hours, value, "Week49Hours") Then
+                RaisePropertyChanged("Week49Hours")
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
 
-            PropertyModified("Week49Hours", OriginalValue, True)
+                PropertyModified("Week49Hours", OriginalValue, True)
+            End If
         End Set
     End Property
 
@@ -690,12 +707,14 @@ Partial Public Class TeacherContractYearViewModel
             ' OriginalValue must be read before ChangePropertyValue so PropertyModified gets the
             ' value before this set.
             Dim OriginalValue = ItemModel.Week50Hours
-            If ChangePropertyValue(ItemModel.Week50Hours, value, "Week50Hours") Then RaisePropertyChanged("Week50Hours")
-            ItemModel.MarkAsModified()
-            If Attached Then ParentCollection.Modified = True
-            Modified = True
+            If ChangePropertyValue(ItemModel.Week50Hours, value, "Week50Hours") Then
+                RaisePropertyChanged("Week50Hours")
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
 
-            PropertyModified("Week50Hours", OriginalValue, True)
+                PropertyModified("Week50Hours", OriginalValue, True)
+            End If
         End Set
     End Property
 
@@ -760,12 +779,14 @@ Partial Public Class TeacherContractYearViewModel
             ' OriginalValue must be read before ChangePropertyValue so PropertyModified gets the
             ' value before this set.
             Dim OriginalValue = ItemModel.Week51Hours
-            If ChangePropertyValue(ItemModel.Week51Hours, value, "Week51Hours") Then RaisePropertyChanged("Week51Hours")
-            ItemModel.MarkAsModified()
-            If Attached Then ParentCollection.Modified = True
-            Modified = True
+            If ChangePropertyValue(ItemModel.Week51Hours, value, "Week51Hours") Then
+                RaisePropertyChanged("Week51Hours")
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
 
-            PropertyModified("Week51Hours", OriginalValue, True)
+                PropertyModified("Week51Hours", OriginalValue, True)
+            End If
         End Set
     End Property
 
@@ -830,12 +851,14 @@ Partial Public Class TeacherContractYearViewModel
             ' OriginalValue must be read before ChangePropertyValue so PropertyModified gets the
             ' value before this set.
             Dim OriginalValue = ItemModel.Week52Hours
-            If ChangePropertyValue(ItemModel.Week52Hours, value, "Week52Hours") Then RaisePropertyChanged("Week52Hours")
-            ItemModel.MarkAsModified()
-            If Attached Then ParentCollection.Modified = True
-            Modified = True
+            If ChangePropertyValue(ItemModel.Week52Hours, value, "Week52Hours") Then
+                RaisePropertyChanged("Week52Hours")
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
 
-            PropertyModified("Week52Hours", OriginalValue, True)
+                PropertyModified("Week52Hours", OriginalValue, True)
+            End If
         End Set
     End Property
 

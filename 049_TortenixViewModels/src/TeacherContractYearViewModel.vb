@@ -630,11 +630,11 @@ Partial Public Class TeacherContractYearViewModel
             Dim originalValue As Byte = Me.ItemModel.Week1Hours
             If Me.ChangePropertyValue(Of Byte)(Me.ItemModel.Week1Hours, value, "Week1Hours") Then
                 MyBase.RaisePropertyChanged("Week1Hours")
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                Me.PropertyModified("Week1Hours", originalValue, True)
             End If
-            Me.ItemModel.MarkAsModified()
-            If Me.Attached Then Me.ParentCollection.Modified = True
-            Me.Modified = True
-            Me.PropertyModified("Week1Hours", originalValue, True)
         End Set
     End Property
 
@@ -699,11 +699,11 @@ Partial Public Class TeacherContractYearViewModel
             Dim originalValue As Byte = Me.ItemModel.Week2Hours
             If Me.ChangePropertyValue(Of Byte)(Me.ItemModel.Week2Hours, value, "Week2Hours") Then
                 MyBase.RaisePropertyChanged("Week2Hours")
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                Me.PropertyModified("Week2Hours", originalValue, True)
             End If
-            Me.ItemModel.MarkAsModified()
-            If Me.Attached Then Me.ParentCollection.Modified = True
-            Me.Modified = True
-            Me.PropertyModified("Week2Hours", originalValue, True)
         End Set
     End Property
 
@@ -768,11 +768,11 @@ Partial Public Class TeacherContractYearViewModel
             Dim originalValue As Byte = Me.ItemModel.Week3Hours
             If Me.ChangePropertyValue(Of Byte)(Me.ItemModel.Week3Hours, value, "Week3Hours") Then
                 MyBase.RaisePropertyChanged("Week3Hours")
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                Me.PropertyModified("Week3Hours", originalValue, True)
             End If
-            Me.ItemModel.MarkAsModified()
-            If Me.Attached Then Me.ParentCollection.Modified = True
-            Me.Modified = True
-            Me.PropertyModified("Week3Hours", originalValue, True)
         End Set
     End Property
 
@@ -837,11 +837,11 @@ Partial Public Class TeacherContractYearViewModel
             Dim originalValue As Byte = Me.ItemModel.Week4Hours
             If Me.ChangePropertyValue(Of Byte)(Me.ItemModel.Week4Hours, value, "Week4Hours") Then
                 MyBase.RaisePropertyChanged("Week4Hours")
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                Me.PropertyModified("Week4Hours", originalValue, True)
             End If
-            Me.ItemModel.MarkAsModified()
-            If Me.Attached Then Me.ParentCollection.Modified = True
-            Me.Modified = True
-            Me.PropertyModified("Week4Hours", originalValue, True)
         End Set
     End Property
 
