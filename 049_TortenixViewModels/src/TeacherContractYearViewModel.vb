@@ -87,16 +87,16 @@ Partial Public Class TeacherContractYearViewModel
             Dim originalValue As Guid = Me.ItemModel.TeacherContractYear
             If Me.ChangePropertyValue(Of Guid)(Me.ItemModel.TeacherContractYear, value, "TeacherContractYear") Then
                 MyBase.RaisePropertyChanged("TeacherContractYear")
+                ' These steps run only when ChangePropertyValue reported a change, so assigning the
+                ' same value again leaves the record as it was. Every field setter below follows the
+                ' same order.
+                Me.ItemModel.MarkAsModified()
+                ' The parent list is only touched while the item is attached; a detached item flags
+                ' only itself.
+                If Me.Attached Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                Me.PropertyModified("TeacherContractYear", originalValue, True)
             End If
-            ' These steps run whether or not ChangePropertyValue reported a change. Assigning the
-            ' same value again still marks the model, this row and, when attached, the parent list
-            ' as modified. Every field setter below follows the same order.
-            Me.ItemModel.MarkAsModified()
-            ' The parent list is only touched while the item is attached; a detached item flags
-            ' only itself.
-            If Me.Attached Then Me.ParentCollection.Modified = True
-            Me.Modified = True
-            Me.PropertyModified("TeacherContractYear", originalValue, True)
         End Set
     End Property
 
@@ -170,11 +170,11 @@ Partial Public Class TeacherContractYearViewModel
             Dim originalValue As Guid = Me.ItemModel.TeacherContract
             If Me.ChangePropertyValue(Of Guid)(Me.ItemModel.TeacherContract, value, "TeacherContract") Then
                 MyBase.RaisePropertyChanged("TeacherContract")
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                Me.PropertyModified("TeacherContract", originalValue, True)
             End If
-            Me.ItemModel.MarkAsModified()
-            If Me.Attached Then Me.ParentCollection.Modified = True
-            Me.Modified = True
-            Me.PropertyModified("TeacherContract", originalValue, True)
         End Set
     End Property
 
@@ -245,11 +245,11 @@ Partial Public Class TeacherContractYearViewModel
             Dim originalValue As Guid = Me.ItemModel.AcademicYear
             If Me.ChangePropertyValue(Of Guid)(Me.ItemModel.AcademicYear, value, "AcademicYear") Then
                 MyBase.RaisePropertyChanged("AcademicYear")
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                Me.PropertyModified("AcademicYear", originalValue, True)
             End If
-            Me.ItemModel.MarkAsModified()
-            If Me.Attached Then Me.ParentCollection.Modified = True
-            Me.Modified = True
-            Me.PropertyModified("AcademicYear", originalValue, True)
         End Set
     End Property
 
@@ -320,11 +320,11 @@ Partial Public Class TeacherContractYearViewModel
             Dim originalValue As Byte = Me.ItemModel.ContractedWeeks
             If Me.ChangePropertyValue(Of Byte)(Me.ItemModel.ContractedWeeks, value, "ContractedWeeks") Then
                 MyBase.RaisePropertyChanged("ContractedWeeks")
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                Me.PropertyModified("ContractedWeeks", originalValue, True)
             End If
-            Me.ItemModel.MarkAsModified()
-            If Me.Attached Then Me.ParentCollection.Modified = True
-            Me.Modified = True
-            Me.PropertyModified("ContractedWeeks", originalValue, True)
         End Set
     End Property
 
@@ -394,11 +394,11 @@ Partial Public Class TeacherContractYearViewModel
             ' below.
             If Me.ChangePropertyValue(Of Integer)(Me.ItemModel.UnprogrammedHours, value, "UnprogrammedHours") Then
                 MyBase.RaisePropertyChanged("UnprogrammedHours")
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                Me.PropertyModified("UnprogrammedHours", originalValue, True)
             End If
-            Me.ItemModel.MarkAsModified()
-            If Me.Attached Then Me.ParentCollection.Modified = True
-            Me.Modified = True
-            Me.PropertyModified("UnprogrammedHours", originalValue, True)
         End Set
     End Property
 
@@ -472,11 +472,11 @@ Partial Public Class TeacherContractYearViewModel
             ' case.
             If Me.ChangePropertyValue(Of Integer)(Me.ItemModel.ContactHours, value, "ContactHours") Then
                 MyBase.RaisePropertyChanged("ContactHours")
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                Me.PropertyModified("ContactHours", originalValue, True)
             End If
-            Me.ItemModel.MarkAsModified()
-            If Me.Attached Then Me.ParentCollection.Modified = True
-            Me.Modified = True
-            Me.PropertyModified("ContactHours", originalValue, True)
         End Set
     End Property
 
@@ -549,11 +549,11 @@ Partial Public Class TeacherContractYearViewModel
             ' case.
             If Me.ChangePropertyValue(Of Integer)(Me.ItemModel.OtherDirectedHours, value, "OtherDirectedHours") Then
                 MyBase.RaisePropertyChanged("OtherDirectedHours")
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                Me.PropertyModified("OtherDirectedHours", originalValue, True)
             End If
-            Me.ItemModel.MarkAsModified()
-            If Me.Attached Then Me.ParentCollection.Modified = True
-            Me.Modified = True
-            Me.PropertyModified("OtherDirectedHours", originalValue, True)
         End Set
     End Property
 
