@@ -31,12 +31,20 @@ Public Class LKCardScheduleLineViewModelCollection : Inherits LKBaseViewModelCol
                         If LKFilter.Length < 3 Then
                             Return Nothing
                         End If
+                        ' Reads made while a search for the same filter is running start no other.
+                        If LKFilter = m_LoadingFilter Then Return Nothing
+                        Dim Filter As String = LKFilter
+                        m_LoadingFilter = Filter
                         ' The task is not awaited, so the getter returns at once.
                         Task.Run(Async Function()
                                      ' Doubling quotes keeps the filter inside the literal.
                                      ' For example, O'B becomes CardSchedule like 'O''B%', a
                                      ' prefix match.
-                                     Await LoadLookupItemsAsync(String.Concat("CardSchedule like '", LKFilter.Replace("'", "''"), "%'"))
+                                     Try
+                                         Await LoadLookupItemsAsync(String.Concat("CardSchedule like '", Filter.Replace("'", "''"), "%'"))
+                                     Finally
+                                         If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                     End Try
                                      RaisePropertyChanged("vmFilteredLK")
                                  End Function).ConfigureAwait(False)
                     End If
@@ -44,7 +52,7 @@ Public Class LKCardScheduleLineViewModelCollection : Inherits LKBaseViewModelCol
                 Else
                     ' A list from GetFilteredLKList wins, and the Take limit applies only when
                     ' it is Nothing.
-                    Dim lst As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim lst As IEnumerable(Of LKCardScheduleLineViewModel) = GetFilteredLKList()
                     If lst IsNot Nothing Then Return lst
                     If EnsembleViewModel.IncludeArchive Then
                         'Use take for performance reasons
@@ -63,6 +71,7 @@ Public Class LKCardScheduleLineViewModelCollection : Inherits LKBaseViewModelCol
     End Property
 
     Private m_vmLK As ObservableCollection(Of LKCardScheduleLineViewModel)
+    Private m_LoadingFilter As String
     Public Property vmLK As ObservableCollection(Of LKCardScheduleLineViewModel)
         Get
             Return m_vmLK
@@ -103,7 +112,7 @@ Public Class LKCardScheduleLineViewModelCollection : Inherits LKBaseViewModelCol
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         ' The search uses the full loaded list, not the filtered view.
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
@@ -129,7 +138,7 @@ Public Class LKCardScheduleLineViewModelCollection : Inherits LKBaseViewModelCol
             ' load on every read.
             vmLK = New ObservableCollection(Of LKCardScheduleLineViewModel)
         Else
-            vmLK = New ObservableCollection(Of LKCardScheduleLineViewModel)
+            Dim newLK As New ObservableCollection(Of LKCardScheduleLineViewModel)
             For Each LK In reply.ModelList
                 'Hack for Studentbase.BaseViewModelList
                 'The model itself is in .model.
@@ -144,8 +153,9 @@ Public Class LKCardScheduleLineViewModelCollection : Inherits LKBaseViewModelCol
                 'BaseViewModelLaist<T> automatically uses the model if in the viewmodel
                 Dim LK_VM As New LKCardScheduleLineViewModel With {.LKCardScheduleLineModel = LK,
                         .ParentCollection = Me}
-                vmLK.Add(LK_VM)
+                newLK.Add(LK_VM)
             Next
+            vmLK = newLK
         End If
         RaisePropertyChanged("vmFilteredLK")
         ' A line is only selected when something was loaded.

@@ -10,15 +10,22 @@ Public Class LKContactActivityItemViewModelCollection
         Get
             Try
                 If vmLK Is Nothing Then
-                    If (LoadLargeTableLKRecords() = False) AndAlso (Me.LKFilter.Length >= 3) Then
+                    ' Reads made while a search for the same filter is running start no other.
+                    If (LoadLargeTableLKRecords() = False) AndAlso (Me.LKFilter.Length >= 3) AndAlso Me.LKFilter <> m_LoadingFilter Then
+                        Dim Filter As String = Me.LKFilter
+                        m_LoadingFilter = Filter
                         Task.Run(Async Function()
-                                     Await LoadLookupItemsAsync("ContactActivity like " + "'" + Me.LKFilter.Replace("'", "''") + "%'")
+                                     Try
+                                         Await LoadLookupItemsAsync("ContactActivity like " + "'" + Filter.Replace("'", "''") + "%'")
+                                     Finally
+                                         If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                     End Try
                                      RaisePropertyChanged("vmFilteredLK")
                                  End Function).ConfigureAwait(False)
                     End If
                     Return Nothing
                 End If
-                Dim tempLK As IEnumerable(Of LKContactViewModel) = Me.GetFilteredLKList()
+                Dim tempLK As IEnumerable(Of LKContactActivityItemViewModel) = Me.GetFilteredLKList()
                 If tempLK IsNot Nothing Then
                     Return tempLK
                 Else
@@ -36,6 +43,7 @@ Public Class LKContactActivityItemViewModelCollection
     End Property
 
     Private m_vmLK As ObservableCollection(Of LKContactActivityItemViewModel)
+    Private m_LoadingFilter As String
     Public Property vmLK() As ObservableCollection(Of LKContactActivityItemViewModel)
         Get
             Return m_vmLK
@@ -65,15 +73,18 @@ Public Class LKContactActivityItemViewModelCollection
     ''' <param name="Index"></param>
     ''' <remarks></remarks>
     Public Sub SetSelected(Index As Integer)
+        Dim filteredLK As IEnumerable(Of LKContactActivityItemViewModel) = Me.vmFilteredLK
+        If filteredLK Is Nothing Then Return
         If Index = -1 Then
-            Me.CurrentLKModel = Me.vmFilteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
+            Me.CurrentLKModel = filteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
         Else
-            Me.CurrentLKModel = Me.vmFilteredLK(Index)
+            Me.CurrentLKModel = filteredLK(Index)
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If Me.vmLK Is Nothing Then Return
         Dim vmLKModel As LKContactActivityItemViewModel = Me.vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault()
-        vmLKModel.LookupChanged()
+        If vmLKModel IsNot Nothing Then vmLKModel.LookupChanged()
     End Sub
 
     Public Overrides Sub FilterChanged()

@@ -12,14 +12,17 @@ Public Class LKDLInvoiceLineViewModelCollection
             Try
                 If VMLK Is Nothing Then
                     If Not LoadLargeTableLKRecords() Then
-                        If LKFilter.Length >= 3 Then
-                            Task.Run(AddressOf LKFilterChangedLoadAsync).ConfigureAwait(False)
+                        ' Reads made while a search for the same filter is running start no other.
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim Filter As String = LKFilter
+                            m_LoadingFilter = Filter
+                            Task.Run(Function() LKFilterChangedLoadAsync(Filter)).ConfigureAwait(False)
                         End If
                     End If
 
                     Return Nothing
                 Else
-                    Dim lks As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim lks As IEnumerable(Of LKDLInvoiceLineViewModel) = GetFilteredLKList()
 
                     If lks IsNot Nothing Then
                         Return lks
@@ -67,16 +70,19 @@ Public Class LKDLInvoiceLineViewModelCollection
     Private m_vmLK As ObservableCollection(Of LKDLInvoiceLineViewModel)
 
     Public Sub SetSelected(Index As Integer)
+        Dim filtered = VMFilteredLK
+        If filtered Is Nothing Then Exit Sub
         If Index = -1 Then
-            CurrentLKModel = VMFilteredLK.Where(Function(x) x.ShowItem = True And Not x.Archive).FirstOrDefault
+            CurrentLKModel = filtered.Where(Function(x) x.ShowItem = True And Not x.Archive).FirstOrDefault
         Else
-            CurrentLKModel = VMFilteredLK(Index)
+            CurrentLKModel = filtered(Index)
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
+        If VMLK Is Nothing Then Exit Sub
         Dim LK = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        LK.LookupChanged("")
+        If LK IsNot Nothing Then LK.LookupChanged("")
 
     End Sub
 
@@ -84,8 +90,14 @@ Public Class LKDLInvoiceLineViewModelCollection
         VMLK = Nothing
     End Sub
 
-    Private Async Function LKFilterChangedLoadAsync() As Task
-        Await LoadLookupItemsAsync("TransID like '" & LKFilter.Replace("'", "''") & "%'", False)
+    Private m_LoadingFilter As String
+
+    Private Async Function LKFilterChangedLoadAsync(Filter As String) As Task
+        Try
+            Await LoadLookupItemsAsync("TransID like '" & Filter.Replace("'", "''") & "%'", False)
+        Finally
+            If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+        End Try
         RaisePropertyChanged("VMFilteredLK")
     End Function
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)

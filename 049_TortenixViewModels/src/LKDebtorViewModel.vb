@@ -264,9 +264,9 @@ Implements ILKDebtorViewModel
     Public ReadOnly Property DebtAllowanceDate As Date? Implements ILKDebtorViewModel.DebtAllowanceDate
         Get
             If Bootstrapper.isDesignMode = True OrElse LKDebtorModel Is Nothing Then
-                ' This string literal is converted to a date at runtime by VB's implicit
-                ' conversion. It is used only for the designer or when no record is loaded.
-                Return "01-Jan-2000"
+                ' The placeholder date is built from its year, month and day, so no culture is
+                ' involved. It is used only for the designer or when no record is loaded.
+                Return New Date(2000, 1, 1)
             Else
 
                 ' An empty date stays Nothing so that the formatting and visibility checks can
@@ -638,7 +638,7 @@ Implements ILKDebtorViewModel
     Public ReadOnly Property DDStartDate As Date? Implements ILKDebtorViewModel.DDStartDate
         Get
             If Bootstrapper.isDesignMode = True OrElse LKDebtorModel Is Nothing Then
-                Return "01-Jan-2000"
+                Return New Date(2000, 1, 1)
             Else
 
                 If LKDebtorModel.DDStartDate.HasValue = True Then
@@ -708,7 +708,7 @@ Implements ILKDebtorViewModel
     Public ReadOnly Property GiftAidAgreementDate As Date? Implements ILKDebtorViewModel.GiftAidAgreementDate
         Get
             If Bootstrapper.isDesignMode = True OrElse LKDebtorModel Is Nothing Then
-                Return "01-Jan-2000"
+                Return New Date(2000, 1, 1)
             Else
 
                 If LKDebtorModel.GiftAidAgreementDate.HasValue = True Then
@@ -1704,7 +1704,7 @@ Implements ILKDebtorViewModel
     Public Property ZendevioContactModel As ZendevioContactModel
         Get
 
-            If ZendevioContactID.HasValue = True Then
+            If ZendevioContactID.HasValue = True AndAlso LKDebtorModel IsNot Nothing Then
 
                 ' The load starts at most once per instance, because GetZendevioDetails sets
                 ' ZendevioLoaded before its first Await. The getter does not wait for it. The
@@ -1757,9 +1757,9 @@ Implements ILKDebtorViewModel
             End If
         End Get
         Set(value As String)
-            ' This assumes the contact model has already loaded. It writes straight into the
-            ' model's EmailSignIn.
-            If ChangePropertyValue(ZendevioContactModel.EmailSignIn, value, "") = True Then
+            ' Nothing is written until the contact model has loaded. After that it writes
+            ' straight into the model's EmailSignIn.
+            If ZendevioContactModel IsNot Nothing AndAlso ChangePropertyValue(ZendevioContactModel.EmailSignIn, value, "") = True Then
                 RaisePropertyChanged("ZendevioSignIn")
                 RaisePropertyChanged("ZendevioSignIn_Visible")
             End If
@@ -1803,9 +1803,12 @@ Implements ILKDebtorViewModel
             End If
         End Get
         Set(value As String)
-            ' This assumes the contact model has already loaded. The value is stored without the
-            ' "@" that the getter adds, so setting "abc" makes the getter return "@abc".
-            If ChangePropertyValue(ZendevioContactModel.ZendevioName, value, "") = True Then
+            ' Nothing is written until the contact model has loaded. The value is stored without the
+            ' "@" that the getter adds, so setting "abc" or "@abc" makes the getter return "@abc".
+            If value IsNot Nothing AndAlso value.StartsWith("@", StringComparison.Ordinal) Then
+                value = value.Substring(1)
+            End If
+            If ZendevioContactModel IsNot Nothing AndAlso ChangePropertyValue(ZendevioContactModel.ZendevioName, value, "") = True Then
                 RaisePropertyChanged("ZendevioName")
                 RaisePropertyChanged("ZendevioName_Visible")
             End If

@@ -13,14 +13,22 @@ Public Class LKExamSessionGradeViewModelCollection
                     If Not LoadLargeTableLKRecords() Then
                         ' Below three characters no server query runs and the getter returns
                         ' Nothing.
-                        If LKFilter.Length >= 3 Then
+                        Dim sFilter As String = LKFilter
+                        If LKFilter.Length >= 3 AndAlso sFilter <> m_LoadingFilter Then
+                            m_LoadingFilter = sFilter
                             ' The load runs in the background, so this read returns Nothing
                             ' and bindings re-read once the change is raised.
                             Task.Run(Async Function()
-                                         ' Doubling quotes keeps a typed apostrophe inside the
-                                         ' literal, and the trailing % makes this a prefix
-                                         ' match.
-                                         Await LoadLookupItemsAsync("ExamSession like '" & LKFilter.Replace("'", "''") & "%'", False)
+                                         Try
+                                             ' Doubling quotes keeps a typed apostrophe inside the
+                                             ' literal, and the trailing % makes this a prefix
+                                             ' match.
+                                             Await LoadLookupItemsAsync("ExamSession like '" & sFilter.Replace("'", "''") & "%'", False)
+                                         Finally
+                                             If m_LoadingFilter = sFilter Then m_LoadingFilter = Nothing
+                                         End Try
+                                         ' A result for a filter that has since changed is dropped.
+                                         If sFilter <> LKFilter Then vmLK = Nothing
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
@@ -28,7 +36,7 @@ Public Class LKExamSessionGradeViewModelCollection
                     Return Nothing
                 Else
                     'Return filtered List
-                    Dim FilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim FilteredList As IEnumerable(Of LKExamSessionGradeViewModel) = GetFilteredLKList()
                     ' A non-null result from GetFilteredLKList bypasses the archive filter and
                     ' the take limit.
                     If FilteredList IsNot Nothing Then Return FilteredList
@@ -52,25 +60,28 @@ Public Class LKExamSessionGradeViewModelCollection
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
         Dim oLKProxy As New ExamSessionGradeProxy
         Dim oLKReply As ServerLKModelListReplyContext(Of LKExamSessionGradeModel) = Await oLKProxy.ExamSessionGradeLookupAsync(Predicate, UseMaster)
+        ' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+        Dim LoadedList As New ObservableCollection(Of LKExamSessionGradeViewModel)
         If Not oLKReply.Success Then
             ' A failed reply still leaves an empty, non-null list, so later reads do not start
             ' another load.
-            vmLK = New ObservableCollection(Of LKExamSessionGradeViewModel)
+            vmLK = LoadedList
         Else
-            vmLK = New ObservableCollection(Of LKExamSessionGradeViewModel)
             For Each oLKModel As LKExamSessionGradeModel In oLKReply.ModelList
                 Dim oLKVM As New LKExamSessionGradeViewModel
                 oLKVM.LKExamSessionGradeModel = oLKModel
                 oLKVM.ParentCollection = Me
-                vmLK.Add(oLKVM)
+                LoadedList.Add(oLKVM)
             Next
+            vmLK = LoadedList
         End If
         RaisePropertyChanged("vmFilteredLK")
-        If vmLK.Count > 0 Then SetSelected(-1)
+        If LoadedList.Count > 0 Then SetSelected(-1)
         Return oLKReply
     End Function
     Private Sub ListChanged(sender As Object, e As EventArgs)
     End Sub
+    Private m_LoadingFilter As String
     Private m_vmLK As ObservableCollection(Of LKExamSessionGradeViewModel)
     Public Property vmLK As ObservableCollection(Of LKExamSessionGradeViewModel)
         Get
@@ -84,15 +95,18 @@ Public Class LKExamSessionGradeViewModelCollection
         End Set
     End Property
     Public Sub SetSelected(Index As Integer)
+        ' A filter change during a load leaves no list to select from.
+        Dim Items = vmFilteredLK
+        If Items Is Nothing Then Return
         If Index = -1 Then
-            Me.CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem And Not x.Archive).FirstOrDefault
+            Me.CurrentLKModel = Items.Where(Function(x) x.ShowItem And Not x.Archive).FirstOrDefault
         Else
             ' Index counts positions in the filtered, limited list, not in vmLK.
-            Me.CurrentLKModel = vmFilteredLK(Index)
+            Me.CurrentLKModel = Items(Index)
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
     Public Overrides Sub FilterChanged()
         ' Clearing the list makes the next read of vmFilteredLK query the server again with

@@ -6,6 +6,7 @@ Imports Tortenix.DataProxy
 Public Class LKHireAssignmentViewModelCollection
     Inherits LKBaseViewModelCollection
     Private m_vmLK As ObservableCollection(Of LKHireAssignmentViewModel)
+    Private m_LoadingFilter As String
     ''' <summary>
     ''' Returns Nothing until vmLK is loaded, and may start that load as a side effect of being
     ''' read.
@@ -16,15 +17,17 @@ Public Class LKHireAssignmentViewModelCollection
                 If vmLK Is Nothing Then
                     If LoadLargeTableLKRecords() = False Then
                         ' -- Load via LKFilter if String length is 3 or more chars
-                        If LKFilter.Length >= 3 Then
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim sFilter As String = LKFilter
+                            m_LoadingFilter = sFilter
                             ' The load is not awaited; when it finishes it raises vmFilteredLK
                             ' changed, so bindings read again.
-                            Task.Run(Function() LoadFilteredLookupItemsAsync()).ConfigureAwait(False)
+                            Task.Run(Function() LoadFilteredLookupItemsAsync(sFilter)).ConfigureAwait(False)
                         End If
                     End If
                     Return Nothing
                 Else
-                    Dim _filtered As IEnumerable(Of LKContactViewModel) = Nothing
+                    Dim _filtered As IEnumerable(Of LKHireAssignmentViewModel) = Nothing
                     _filtered = GetFilteredLKList()
                     If _filtered IsNot Nothing Then
                         Return _filtered
@@ -66,26 +69,38 @@ Public Class LKHireAssignmentViewModelCollection
     End Sub
 
     Public Sub SetSelected(Index As Integer)
+        ' A filter change during a load leaves no list to select from.
+        Dim Items = vmFilteredLK
+        If Items Is Nothing Then Return
         If Index = -1 Then
             ' -1 selects the first shown, non-archived entry.
-            CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
+            CurrentLKModel = Items.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
         Else
             ' An index outside the filtered list selects Nothing.
-            CurrentLKModel = vmFilteredLK.ElementAtOrDefault(Index)
+            CurrentLKModel = Items.ElementAtOrDefault(Index)
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If vmLK Is Nothing Then Return
         Dim m_fLVM As LKHireAssignmentViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-        m_fLVM.LookupChanged("")
+        If m_fLVM IsNot Nothing Then
+            m_fLVM.LookupChanged("")
+        End If
     End Sub
     Public Overrides Sub FilterChanged()
         ' Clearing vmLK makes the next read of vmFilteredLK load again.
         vmLK = Nothing
     End Sub
-    Private Async Function LoadFilteredLookupItemsAsync() As Task
-        ' Single quotes are doubled to keep the filter inside the string literal, e.g. O'Neil
-        ' becomes O''Neil; the % makes it a prefix match.
-        Await LoadLookupItemsAsync("DateProvided like '" & Replace(LKFilter, "'", "''") & "%'", False)
+    Private Async Function LoadFilteredLookupItemsAsync(sFilter As String) As Task
+        Try
+            ' Single quotes are doubled to keep the filter inside the string literal, e.g. O'Neil
+            ' becomes O''Neil; the % makes it a prefix match.
+            Await LoadLookupItemsAsync("DateProvided like '" & Replace(sFilter, "'", "''") & "%'", False)
+        Finally
+            If m_LoadingFilter = sFilter Then m_LoadingFilter = Nothing
+        End Try
+        ' A result for a filter that has since changed is dropped.
+        If sFilter <> LKFilter Then vmLK = Nothing
         RaisePropertyChanged("vmFilteredLK")
     End Function
 
@@ -93,19 +108,21 @@ Public Class LKHireAssignmentViewModelCollection
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim m_bllProxy As New Tortenix.DataProxy.HireAssignmentProxy
         Dim m_repCONCmessage = Await m_bllProxy.HireAssignmentLookupAsync(Predicate, UseMaster)
+        ' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+        Dim LoadedList As New ObservableCollection(Of LKHireAssignmentViewModel)
         If m_repCONCmessage.Success = False Then
             ' A failed reply still leaves an empty list, so vmFilteredLK does not start another
             ' load.
-            vmLK = New ObservableCollection(Of LKHireAssignmentViewModel)
+            vmLK = LoadedList
         Else
-            vmLK = New ObservableCollection(Of LKHireAssignmentViewModel)
             For Each _tDSP As LKHireAssignmentModel In m_repCONCmessage.ModelList
                 Dim m_vmLKDSP As New LKHireAssignmentViewModel With {.LKHireAssignmentModel = _tDSP, .ParentCollection = Me}
-                vmLK.Add(m_vmLKDSP)
+                LoadedList.Add(m_vmLKDSP)
             Next
+            vmLK = LoadedList
         End If
         RaisePropertyChanged("vmFilteredLK")
-        If vmLK.Count > 0 Then
+        If LoadedList.Count > 0 Then
             SetSelected(-1)
         End If
         Return m_repCONCmessage

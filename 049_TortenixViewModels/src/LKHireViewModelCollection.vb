@@ -9,21 +9,23 @@ Public Class LKHireViewModelCollection
 
         vPrx = New Tortenix.DataProxy.HireProxy
         vRep = Await vPrx.HireLookupAsync(Predicate, UseMaster)
+        ' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+        Dim LoadedList As New ObjectModel.ObservableCollection(Of LKHireViewModel)
         If Not vRep.Success Then
             ' A failed load still leaves an empty list rather than Nothing, so reading
             ' vmFilteredLK does not start another load.
-            vmLK = New ObjectModel.ObservableCollection(Of LKHireViewModel)
+            vmLK = LoadedList
         Else
-            vmLK = New ObjectModel.ObservableCollection(Of LKHireViewModel)
             For Each x In vRep.ModelList
                 y = New LKHireViewModel
                 y.LKHireModel = x
                 y.ParentCollection = Me
-                vmLK.Add(y)
+                LoadedList.Add(y)
             Next
+            vmLK = LoadedList
         End If
         RaisePropertyChanged("vmFilteredLK")
-        If vmLK.Count > 0 Then
+        If LoadedList.Count > 0 Then
             ' -1 selects the first shown item that is not archived.
             SetSelected(-1)
         End If
@@ -36,6 +38,7 @@ Public Class LKHireViewModelCollection
     End Function
 
     Private m_vmLK As ObjectModel.ObservableCollection(Of LKHireViewModel)
+    Private m_LoadingFilter As String
     Public Property vmLK As ObjectModel.ObservableCollection(Of LKHireViewModel)
         Get
             Return m_vmLK
@@ -63,11 +66,14 @@ Public Class LKHireViewModelCollection
     End Sub
 
     Public Sub SetSelected(Index As Integer)
+        ' A filter change during a load leaves no list to select from.
+        Dim Items = vmFilteredLK
+        If Items Is Nothing Then Return
         If Index = -1 Then
-            CurrentLKModel = (From x In vmFilteredLK Where x.ShowItem And Not x.Archive).FirstOrDefault
+            CurrentLKModel = (From x In Items Where x.ShowItem And Not x.Archive).FirstOrDefault
         Else
             ' An index out of range selects Nothing.
-            CurrentLKModel = vmFilteredLK.ElementAtOrDefault(Index)
+            CurrentLKModel = Items.ElementAtOrDefault(Index)
         End If
     End Sub
 
@@ -79,13 +85,15 @@ Public Class LKHireViewModelCollection
                     ' characters, a background load starts and then raises vmFilteredLK again so
                     ' bindings re-read it.
                     If Not LoadLargeTableLKRecords() Then
-                        If LKFilter.Length >= 3 Then
-                            Task.Run(Function() LoadFilteredItemsAsync()).ConfigureAwait(False)
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim sFilter As String = LKFilter
+                            m_LoadingFilter = sFilter
+                            Task.Run(Function() LoadFilteredItemsAsync(sFilter)).ConfigureAwait(False)
                         End If
                     End If
                     Return Nothing
                 Else
-                    Dim y As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim y As IEnumerable(Of LKHireViewModel) = GetFilteredLKList()
                     If y IsNot Nothing Then
                         Return y
                     Else
@@ -103,10 +111,16 @@ Public Class LKHireViewModelCollection
         End Get
     End Property
 
-    Private Async Function LoadFilteredItemsAsync() As Task
-        ' Quotes are doubled so the filter stays inside the literal, and the trailing % matches by
-        ' prefix, e.g. "abc" becomes "ApplicationDate like 'abc%'".
-        Await LoadLookupItemsAsync(String.Concat("ApplicationDate like '", If(LKFilter, "").Replace("'", "''"), "%'"), False)
+    Private Async Function LoadFilteredItemsAsync(sFilter As String) As Task
+        Try
+            ' Quotes are doubled so the filter stays inside the literal, and the trailing % matches by
+            ' prefix, e.g. "abc" becomes "ApplicationDate like 'abc%'".
+            Await LoadLookupItemsAsync(String.Concat("ApplicationDate like '", If(sFilter, "").Replace("'", "''"), "%'"), False)
+        Finally
+            If m_LoadingFilter = sFilter Then m_LoadingFilter = Nothing
+        End Try
+        ' A result for a filter that has since changed is dropped.
+        If sFilter <> LKFilter Then vmLK = Nothing
         RaisePropertyChanged("vmFilteredLK")
 
     End Function

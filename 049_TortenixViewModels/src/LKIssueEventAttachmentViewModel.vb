@@ -7,6 +7,7 @@ Public Class LKIssueEventAttachmentViewModelCollection
   Inherits LKBaseViewModelCollection
 
   Private m_vmLK As ObservableCollection(Of LKIssueEventAttachmentViewModel)
+  Private m_LoadingFilter As String
   Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKIssueEventAttachmentViewModel)
     Get
       Try
@@ -14,20 +15,28 @@ Public Class LKIssueEventAttachmentViewModelCollection
           If Not LoadLargeTableLKRecords() Then
             ' With fewer than three filter characters nothing is fetched, so the list stays
             ' Nothing until the filter grows.
-            If LKFilter.Length >= 3 Then
+            If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+              Dim sFilter As String = LKFilter
+              m_LoadingFilter = sFilter
               ' The load runs in the background and this getter returns Nothing for now; raising
               ' vmFilteredLK afterwards makes bindings read it again once vmLK is filled.
               Task.Run(Async Function()
-                         ' Doubling each single quote keeps the filter text inside the string
-                         ' literal; the trailing % turns it into a prefix match.
-                         Await LoadLookupItemsAsync("IssueEventID like '" & LKFilter.Replace("'", "''") & "%'", False)
+                         Try
+                           ' Doubling each single quote keeps the filter text inside the string
+                           ' literal; the trailing % turns it into a prefix match.
+                           Await LoadLookupItemsAsync("IssueEventID like '" & sFilter.Replace("'", "''") & "%'", False)
+                         Finally
+                           If m_LoadingFilter = sFilter Then m_LoadingFilter = Nothing
+                         End Try
+                         ' A result for a filter that has since changed is dropped.
+                         If sFilter <> LKFilter Then vmLK = Nothing
                          RaisePropertyChanged("vmFilteredLK")
                        End Function).ConfigureAwait(False)
             End If
           End If
           Return Nothing
         End If
-        Dim LookupList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+        Dim LookupList As IEnumerable(Of LKIssueEventAttachmentViewModel) = GetFilteredLKList()
         ' A non-Nothing list from GetFilteredLKList is returned as is, without the archive check
         ' or the LookupTakeNo limit.
         If Not LookupList Is Nothing Then
@@ -77,17 +86,21 @@ Public Class LKIssueEventAttachmentViewModelCollection
   Public Sub SetSelected(ByVal Index As Integer)
     ' Index -1 picks the first item that is shown and not archived; any other index that is out
     ' of range gives Nothing.
+    ' A filter change during a load leaves no list to select from.
+    Dim Items = vmFilteredLK
+    If Items Is Nothing Then Return
     If Index = -1 Then
-      CurrentLKModel = (From LK In vmFilteredLK Where LK.ShowItem And Not LK.Archive).FirstOrDefault
+      CurrentLKModel = (From LK In Items Where LK.ShowItem And Not LK.Archive).FirstOrDefault
     Else
-      CurrentLKModel = vmFilteredLK.ElementAtOrDefault(Index)
+      CurrentLKModel = Items.ElementAtOrDefault(Index)
     End If
 
   End Sub
 
   Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
+    If vmLK Is Nothing Then Return
     Dim LK = (From L In vmLK Where L.ID = ID).FirstOrDefault
-    LK.LookupChanged("")
+    If LK IsNot Nothing Then LK.LookupChanged("")
   End Sub
 
   Public Overrides Sub FilterChanged()
@@ -99,20 +112,22 @@ Public Class LKIssueEventAttachmentViewModelCollection
   Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMaster As Boolean = False) As Task(Of ServerReplyContext)
     Dim proxy As New DataProxy.IssueEventAttachmentProxy
     Dim LKReply = Await proxy.IssueEventAttachmentLookupAsync(Predicate, UseMaster)
+    ' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+    Dim LoadedList As New ObservableCollection(Of LKIssueEventAttachmentViewModel)
     If Not LKReply.Success Then
       ' A failed reply still leaves an empty collection rather than Nothing, so vmFilteredLK
       ' does not start another load; the failure is passed back in the returned reply.
-      vmLK = New ObservableCollection(Of LKIssueEventAttachmentViewModel)
+      vmLK = LoadedList
     Else
-      vmLK = New ObservableCollection(Of LKIssueEventAttachmentViewModel)
       For Each LKM In LKReply.ModelList
-        vmLK.Add(New LKIssueEventAttachmentViewModel With {.LKIssueEventAttachmentModel = LKM, .ParentCollection = Me})
+        LoadedList.Add(New LKIssueEventAttachmentViewModel With {.LKIssueEventAttachmentModel = LKM, .ParentCollection = Me})
       Next
+      vmLK = LoadedList
     End If
     ' Raised before SetSelected so bindings see the new list before the current item changes.
     RaisePropertyChanged("vmFilteredLK")
     ' SetSelected runs only when at least one item was loaded.
-    If vmLK.Count > 0 Then
+    If LoadedList.Count > 0 Then
       SetSelected(-1)
     End If
     Return LKReply

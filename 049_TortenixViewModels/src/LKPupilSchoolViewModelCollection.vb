@@ -10,6 +10,7 @@ Public Class LKPupilSchoolViewModelCollection
     Inherits LKBaseViewModelCollection
 
     Private m_vmLK As ObservableCollection(Of LKPupilSchoolViewModel)
+    Private m_LoadingFilter As String
 #Region "Properties"
 
     Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKPupilSchoolViewModel)
@@ -22,15 +23,17 @@ Public Class LKPupilSchoolViewModelCollection
                     If LoadLargeTableLKRecords() Then
                         Return Nothing
                     Else
-                        If LKFilter.Length >= 3 Then
+                        ' Reads made while a search for the same filter is running start no other.
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
                             ' The getter does not wait; LoadLKItems raises vmFilteredLK when done
                             ' so bindings read it again.
+                            m_LoadingFilter = LKFilter
                             Task.Run(AddressOf LoadLKItems).ConfigureAwait(False)
                         End If
                     End If
                     Return Nothing
                 End If
-                Dim FilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim FilteredList As IEnumerable(Of LKPupilSchoolViewModel) = GetFilteredLKList()
                 If FilteredList IsNot Nothing Then
                     Return FilteredList
                 End If
@@ -66,17 +69,20 @@ Public Class LKPupilSchoolViewModelCollection
     End Sub
 
     Public Sub SetSelected(Index As Integer)
+        ' A filter change during a load leaves no list to select from.
+        Dim Items = vmFilteredLK
+        If Items Is Nothing Then Return
         If Index = -1 Then
-            Me.CurrentLKModel = vmFilteredLK.Where(Function(x) (x.ShowItem And x.Archive = False)).FirstOrDefault
+            Me.CurrentLKModel = Items.Where(Function(x) (x.ShowItem And x.Archive = False)).FirstOrDefault
         Else
             ' Index counts into the filtered, capped list, not into vmLK.
-            CurrentLKModel = vmFilteredLK(Index)
+            CurrentLKModel = Items(Index)
         End If
     End Sub
 #End Region
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim LK = vmLK.Where(Function(x) (x.ID = ID)).FirstOrDefault
-        LK.LookupChanged()
+        Dim LK = vmLK?.Where(Function(x) (x.ID = ID)).FirstOrDefault
+        If LK IsNot Nothing Then LK.LookupChanged()
     End Sub
     Public Overrides Sub FilterChanged()
         ' Clearing the list makes the next read of vmFilteredLK start a search with the new
@@ -87,7 +93,15 @@ Public Class LKPupilSchoolViewModelCollection
     Private Async Function LoadLKItems() As Task
         ' Doubling apostrophes keeps the filter inside the quoted literal and matches SchoolIDs
         ' starting with it, e.g. O'B becomes 'O''B%'.
-        Await LoadLookupItemsAsync("SchoolID like '" & LKFilter.Replace("'", "''") & "%'")
+        Dim Filter As String = If(m_LoadingFilter, LKFilter)
+        Try
+            Await LoadLookupItemsAsync("SchoolID like '" & Filter.Replace("'", "''") & "%'")
+        Finally
+            If Filter = m_LoadingFilter Then m_LoadingFilter = Nothing
+        End Try
+        ' Items loaded for a filter that has since changed are dropped, so the next read loads
+        ' for the current filter.
+        If Filter <> LKFilter Then vmLK = Nothing
         RaisePropertyChanged("vmFilteredLK")
     End Function
 
@@ -95,20 +109,21 @@ Public Class LKPupilSchoolViewModelCollection
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
         Dim PupilSchoolProxy As New PupilSchoolProxy
         Dim vmList = Await PupilSchoolProxy.PupilSchoolLookupAsync(Predicate, UseMaster)
+        Dim LoadedList As New ObservableCollection(Of LKPupilSchoolViewModel)
         If vmList.Success Then
-            vmLK = New ObservableCollection(Of LKPupilSchoolViewModel)
             For Each LK In vmList.ModelList
                 Dim vm As New LKPupilSchoolViewModel With {.LKPupilSchoolModel = LK, .ParentCollection = Me}
-                vmLK.Add(vm)
+                LoadedList.Add(vm)
             Next
+            vmLK = LoadedList
         Else
             ' A failed lookup still leaves an empty, non-Nothing list, so no new search starts
             ' until the filter changes.
-            vmLK = New ObservableCollection(Of LKPupilSchoolViewModel)
+            vmLK = LoadedList
         End If
         RaisePropertyChanged("vmFilteredLK")
         ' Auto-selection runs only when something was loaded.
-        If vmLK.Count > 0 Then
+        If LoadedList.Count > 0 Then
             SetSelected(-1)
         End If
         Return vmList

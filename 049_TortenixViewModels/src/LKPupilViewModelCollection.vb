@@ -7,6 +7,7 @@ Public Class LKPupilViewModelCollection
     Inherits LKBaseViewModelCollection
 
     Private m_vmLK As ObjectModel.ObservableCollection(Of LKPupilViewModel)
+    Private m_LoadingFilter As String
 
     Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKPupilViewModel)
         Get
@@ -16,22 +17,32 @@ Public Class LKPupilViewModelCollection
                 ' afterwards makes the view read this property again.
                 If vmLK Is Nothing Then
                     If Not LoadLargeTableLKRecords() Then
-                        If LKFilter.Length >= 3 Then
+                        ' Reads made while a search for the same filter is running start no other.
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim Filter As String = LKFilter
+                            m_LoadingFilter = Filter
                             Task.Run(Async Function()
                                          ' Single quotes are doubled so the filter stays one
                                          ' string literal, and the trailing % makes it a prefix
                                          ' match, e.g. O'Ne gives PupilNo like 'O''Ne%'.
-                                         Await LoadLookupItemsAsync("PupilNo like '" & LKFilter.Replace("'", "''") & "%'", False)
+                                         Try
+                                             Await LoadLookupItemsAsync("PupilNo like '" & Filter.Replace("'", "''") & "%'", False)
+                                         Finally
+                                             If m_LoadingFilter = Filter Then m_LoadingFilter = Nothing
+                                         End Try
+                                         ' Pupils loaded for a filter that has since changed are
+                                         ' dropped, so the next read loads for the current filter.
+                                         If Filter <> LKFilter Then vmLK = Nothing
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
                     End If
                     Return Nothing
                 End If
-                Dim FilteredLK As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim FilteredLK As IEnumerable(Of LKPupilViewModel) = GetFilteredLKList()
                 If FilteredLK IsNot Nothing Then
                     'Case Look up has a filter so use it 
-                    Return FilteredLK
+                    Return FilteredLK.ToList()
                 Else
                     If EnsembleViewModel.IncludeArchive Then
                         Return vmLK.Take(EnsembleViewModel.LookupTakeNo)
@@ -64,16 +75,19 @@ Public Class LKPupilViewModelCollection
     End Sub
 
     Public Sub SetSelected(Index As Integer)
+        ' A filter change during a load leaves no list to select from.
+        Dim Items = vmFilteredLK
+        If Items Is Nothing Then Return
         If Index = -1 Then
             ' Index -1 picks the first shown, non-archived pupil, or Nothing if there is none.
-            CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem = True And Not x.Archive = True).FirstOrDefault
+            CurrentLKModel = Items.Where(Function(x) x.ShowItem = True And Not x.Archive = True).FirstOrDefault
         Else
-            CurrentLKModel = vmFilteredLK(Index)
+            CurrentLKModel = Items(Index)
         End If
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
@@ -89,18 +103,20 @@ Public Class LKPupilViewModelCollection
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
         Dim _proxy As New PupilProxy()
         Dim ModelListReply As ServerLKModelListReplyContext(Of LKPupilModel) = Await _proxy.PupilLookupAsync(Predicate, UseMaster)
+        ' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+        Dim LoadedList As New ObjectModel.ObservableCollection(Of LKPupilViewModel)
         If ModelListReply.Success = False Then
             ' A failed reply still leaves an empty list rather than Nothing, so no further load
             ' starts until the filter changes.
-            vmLK = New ObjectModel.ObservableCollection(Of LKPupilViewModel)
+            vmLK = LoadedList
         Else
-            vmLK = New ObjectModel.ObservableCollection(Of LKPupilViewModel)
             For Each LK As LKPupilModel In ModelListReply.ModelList
-                vmLK.Add(New LKPupilViewModel With {.LKPupilModel = LK, .ParentCollection = Me})
+                LoadedList.Add(New LKPupilViewModel With {.LKPupilModel = LK, .ParentCollection = Me})
             Next
+            vmLK = LoadedList
         End If
         RaisePropertyChanged("vmFilteredLK")
-        If vmLK.Count > 0 Then SetSelected(-1)
+        If LoadedList.Count > 0 Then SetSelected(-1)
         Return ModelListReply
     End Function
 

@@ -40,9 +40,9 @@ Public Class LKRelationshipTypeViewModelCollection
                         ' This is a case-insensitive prefix match of RelationshipTypeDsc against
                         ' LKFilter. For example, a filter of "gr" keeps "Grandparent" but not
                         ' "Step Grandparent".
-                        Return vmLK.Where(Function(x) x.RelationshipTypeDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.RelationshipTypeDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     Else
-                        Return vmLK.Where(Function(x) x.RelationshipTypeDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.RelationshipTypeDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo).ToList()
 
                     End If
                 End If
@@ -96,7 +96,8 @@ Public Class LKRelationshipTypeViewModelCollection
 
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        Dim ModifiedItem As LKRelationshipTypeViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        If ModifiedItem IsNot Nothing Then ModifiedItem.LookupChanged("")
 
     End Sub
 #End Region

@@ -40,9 +40,9 @@ Public Class LKRepairerViewModelCollection
                 Else
                     If IncludeArchive Then
                         ' Both sides are lowercased, so the prefix match ignores case.
-                        Return vmLK.Where(Function(x) x.ContactName.ToLower.StartsWith(LKFilter.ToLower)).Take(LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.ContactName.ToLower.StartsWith(LKFilter.ToLower)).Take(LookupTakeNo).ToList()
                     Else
-                        Return vmLK.Where(Function(x) x.ContactName.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.ContactName.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(LookupTakeNo).ToList()
                     End If
                 End If
             Catch ex As Exception
@@ -65,7 +65,8 @@ Public Class LKRepairerViewModelCollection
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged()
+        Dim LItem As LKRepairerViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        If Not LItem Is Nothing Then LItem.LookupChanged()
     End Sub
 
 #End Region

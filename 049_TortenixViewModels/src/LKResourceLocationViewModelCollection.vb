@@ -29,9 +29,9 @@ Public Class LKResourceLocationViewModelCollection
                     Return Filtered.Where(Function(x) Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
                 Else
                     If (EnsembleViewModel.IncludeArchive = True) Then
-                        Return vmLK.Where(Function(x) x.ResourceLocationDsc.ToLower().StartsWith(LKFilter.ToLower())).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.ResourceLocationDsc.ToLower().StartsWith(LKFilter.ToLower())).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     End If
-                    Return vmLK.Where(Function(x) x.ResourceLocationDsc.ToLower().StartsWith(LKFilter.ToLower()) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
+                    Return vmLK.Where(Function(x) x.ResourceLocationDsc.ToLower().StartsWith(LKFilter.ToLower()) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo).ToList()
                 End If
 
             Catch ex As Exception
@@ -74,7 +74,7 @@ Public Class LKResourceLocationViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault().LookupChanged("")
+        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)

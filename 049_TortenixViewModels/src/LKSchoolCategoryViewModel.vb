@@ -32,11 +32,11 @@ Public Class LKSchoolCategoryViewModelCollection
                     If ViewModels.EnsembleViewModel.IncludeArchive Then
                         Return vmLK _
                             .Where(Function(x) x.SchoolCategoryDsc.ToLower.StartsWith(LKFilter.ToLower)) _
-                            .Take(ViewModels.EnsembleViewModel.LookupTakeNo)
+                            .Take(ViewModels.EnsembleViewModel.LookupTakeNo).ToList()
                     Else
                         Return vmLK _
                             .Where(Function(x) (x.SchoolCategoryDsc.ToLower.StartsWith(LKFilter.ToLower)) AndAlso (x.Archive = False)) _
-                            .Take(ViewModels.EnsembleViewModel.LookupTakeNo)
+                            .Take(ViewModels.EnsembleViewModel.LookupTakeNo).ToList()
                     End If
                 End If
             Catch ex As Exception
@@ -84,10 +84,11 @@ Public Class LKSchoolCategoryViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If vmLK Is Nothing Then Return
         Dim R As LKSchoolCategoryViewModel = vmLK.Where(Function(LK) LK.ID = ID) _
                 .FirstOrDefault
 
-        R.LookupChanged("")
+        If R IsNot Nothing Then R.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)

@@ -39,9 +39,9 @@ Public Class LKSchoolTypeViewModelCollection
                     If EnsembleViewModel.IncludeArchive Then
                         ' The prefix match ignores case because both sides are lowered, so "mu"
                         ' matches "Music School".
-                        Return vmLK.Where(Function(x) x.SchoolTypeDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.SchoolTypeDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     Else
-                        Return vmLK.Where(Function(x) x.SchoolTypeDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.SchoolTypeDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     End If
                 End If
             Catch ex As Exception
@@ -79,7 +79,8 @@ Public Class LKSchoolTypeViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        Dim Item As LKSchoolTypeViewModel = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        If Item IsNot Nothing Then Item.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)

@@ -9,6 +9,7 @@ Public Class LKStudyMemberViewModelCollection
     Inherits LKBaseViewModelCollection
 
     Private m_vmLK As ObservableCollection(Of LKStudyMemberViewModel)
+    Private m_LoadingFilter As String
 
     Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKStudyMemberViewModel)
         Get
@@ -17,21 +18,31 @@ Public Class LKStudyMemberViewModelCollection
                     If Not LoadLargeTableLKRecords() Then
                         ' With fewer than three letters typed, nothing is requested and the list
                         ' stays empty.
-                        If LKFilter.Length >= 3 Then
+                        ' Reads made while a search for the same filter is running start no other.
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
                             ' The load runs in the background. This read returns Nothing, and the
                             ' list is raised again once the items arrive.
+                            Dim RequestedFilter As String = LKFilter
+                            m_LoadingFilter = RequestedFilter
                             Task.Run(Async Function()
                                          ' Single quotes are doubled so the typed text stays
                                          ' inside the LIKE prefix, e.g. O'Br becomes Study like
                                          ' 'O''Br%'.
-                                         Await Me.LoadLookupItemsAsync("Study like '" & Me.LKFilter.Replace("'", "''") & "%'", False)
+                                         Try
+                                             Await Me.LoadLookupItemsAsync("Study like '" & RequestedFilter.Replace("'", "''") & "%'", False)
+                                         Finally
+                                             If m_LoadingFilter = RequestedFilter Then m_LoadingFilter = Nothing
+                                         End Try
+                                         If RequestedFilter <> Me.LKFilter Then
+                                             vmLK = Nothing
+                                         End If
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
                     End If
                     Return Nothing
                 End If
-                Dim FilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim FilteredList As IEnumerable(Of LKStudyMemberViewModel) = GetFilteredLKList()
                 If FilteredList IsNot Nothing Then
                     Return FilteredList
                 End If
@@ -68,19 +79,22 @@ Public Class LKStudyMemberViewModelCollection
     End Sub
 
     Public Sub SetSelected(ByVal Index As Integer)
+        ' A filter change during a load leaves no list to select from.
+        Dim Items = vmFilteredLK
+        If Items Is Nothing Then Return
         If Index = -1 Then
             ' An index of -1 selects the first shown entry that is not archived, or Nothing if
             ' there is none.
-            CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
+            CurrentLKModel = Items.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
         Else
-            CurrentLKModel = vmFilteredLK(Index)
+            CurrentLKModel = Items(Index)
         End If
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
         Dim LKVM As LKStudyMemberViewModel
-        LKVM = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-        LKVM.LookupChanged("")
+        LKVM = vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault
+        LKVM?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
@@ -92,21 +106,23 @@ Public Class LKStudyMemberViewModelCollection
         Dim LKProxy As New StudyMemberProxy
         Dim LKReplyContext As ServerLKModelListReplyContext(Of LKStudyMemberModel)
         LKReplyContext = Await LKProxy.StudyMemberLookupAsync(Predicate, UseMaster)
+        ' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+        Dim LoadedList As New ObservableCollection(Of LKStudyMemberViewModel)
         ' A failed reply still leaves an empty list, so vmLK is no longer Nothing and later reads
         ' do not query again.
         If Not LKReplyContext.Success Then
-            vmLK = New ObservableCollection(Of LKStudyMemberViewModel)
+            vmLK = LoadedList
         Else
-            vmLK = New ObservableCollection(Of LKStudyMemberViewModel)
             For Each LKModel In LKReplyContext.ModelList
                 Dim vmLKModel As New LKStudyMemberViewModel
                 vmLKModel.LKStudyMemberModel = LKModel
                 vmLKModel.ParentCollection = Me
-                vmLK.Add(vmLKModel)
+                LoadedList.Add(vmLKModel)
             Next
+            vmLK = LoadedList
         End If
         RaisePropertyChanged("vmFilteredLK")
-        If vmLK.Count > 0 Then
+        If LoadedList.Count > 0 Then
             SetSelected(-1)
         End If
         Return LKReplyContext

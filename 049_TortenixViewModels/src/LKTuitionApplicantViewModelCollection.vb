@@ -7,6 +7,7 @@ Imports Tortenix.Core.ViewModels
 Public Class LKTuitionApplicantViewModelCollection
     Inherits LKBaseViewModelCollection
     Private m_vmLK As Collections.ObjectModel.ObservableCollection(Of LKTuitionApplicantViewModel)
+    Private m_LoadingFilter As String
     Public Sub New()
     End Sub
     Public ReadOnly Property vmFilteredLK() As IEnumerable(Of LKTuitionApplicantViewModel)
@@ -15,12 +16,21 @@ Public Class LKTuitionApplicantViewModelCollection
                 If vmLK Is Nothing Then
                     If LoadLargeTableLKRecords() = False Then
                         ' e.g 3 characters.
-                        If LKFilter.Length >= 3 Then
+                        If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
+                            Dim vFilter As String = LKFilter
+                            m_LoadingFilter = vFilter
                             Task.Run(Async Function()
                                          ' Doubling each single quote keeps the typed text inside
                                          ' the quoted literal, e.g. O'Br becomes 'O''Br%'; the
                                          ' trailing % makes it a prefix match.
-                                         Await LoadLookupItemsAsync("PupilID like '" & LKFilter.Replace("'", "''") & "%'", False)
+                                         Try
+                                             Await LoadLookupItemsAsync("PupilID like '" & vFilter.Replace("'", "''") & "%'", False)
+                                         Finally
+                                             Threading.Interlocked.CompareExchange(m_LoadingFilter, Nothing, vFilter)
+                                         End Try
+                                         ' Applicants loaded for a filter that has since changed are
+                                         ' dropped, so the next read loads for the current filter.
+                                         If vFilter <> LKFilter Then vmLK = Nothing
                                          RaisePropertyChanged("vmFilteredLK")
                                      End Function).ConfigureAwait(False)
                         End If
@@ -31,7 +41,7 @@ Public Class LKTuitionApplicantViewModelCollection
                     Return Nothing
                 End If
 
-                Dim vLK As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim vLK As IEnumerable(Of LKTuitionApplicantViewModel) = GetFilteredLKList()
                 If vLK Is Nothing Then
                     If EnsembleViewModel.IncludeArchive = True Then
                         Return vmLK.Take(EnsembleViewModel.LookupTakeNo)
@@ -69,15 +79,18 @@ Public Class LKTuitionApplicantViewModelCollection
 
     End Sub
     Public Overloads Sub SetSelected(Index As Integer)
+        ' A filter change during a load leaves no list to select from.
+        Dim Items = vmFilteredLK
+        If Items Is Nothing Then Return
         If Index = -1 Then
             ' Index -1 picks the first shown, non-archived item, or Nothing if there is none.
-            CurrentLKModel = vmFilteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
+            CurrentLKModel = Items.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
         Else
-            CurrentLKModel = vmFilteredLK(Index)
+            CurrentLKModel = Items(Index)
         End If
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
     Public Overrides Sub FilterChanged()
         ' Clearing vmLK makes the next read of vmFilteredLK query the server with the new filter.
@@ -86,21 +99,23 @@ Public Class LKTuitionApplicantViewModelCollection
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim vLookUpProxy As New Tortenix.DataProxy.TuitionApplicantProxy
         Dim vsret As Models.ServerLKModelListReplyContext(Of LKTuitionApplicantModel) = Await vLookUpProxy.TuitionApplicantLookupAsync(Predicate, UseMaster)
+        ' The list is filled and counted here, as a filter change may clear vmLK meanwhile.
+        Dim LoadedList As New Collections.ObjectModel.ObservableCollection(Of LKTuitionApplicantViewModel)
         If vsret.Success = False Then
             ' A failed load still leaves an empty, non-null collection, so the getter does not
             ' start another load on each read.
-            vmLK = New Collections.ObjectModel.ObservableCollection(Of LKTuitionApplicantViewModel)
+            vmLK = LoadedList
         Else
-            vmLK = New Collections.ObjectModel.ObservableCollection(Of LKTuitionApplicantViewModel)
             For Each nm As LKTuitionApplicantModel In vsret.ModelList
                 Dim newlk As New LKTuitionApplicantViewModel
                 newlk.LKTuitionApplicantModel = nm
                 newlk.ParentCollection = Me
-                vmLK.Add(newlk)
+                LoadedList.Add(newlk)
             Next
+            vmLK = LoadedList
         End If
         RaisePropertyChanged("vmFilteredLK")
-        If vmLK.Count > 0 Then SetSelected(-1)
+        If LoadedList.Count > 0 Then SetSelected(-1)
         Return vsret
     End Function
     Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)

@@ -43,10 +43,10 @@ Public Class LKUserRightViewModelCollection
         Else
 
           If EnsembleViewModel.IncludeArchive Then
-            Return vmLK.Where(Function(x) x.UserGroupDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+            Return vmLK.Where(Function(x) x.UserGroupDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
           Else
             ' The prefix match lowercases both sides, so "adm" matches "Administrators".
-            Return vmLK.Where(Function(x) x.UserGroupDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)      'Take limits the records shown
+            Return vmLK.Where(Function(x) x.UserGroupDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo).ToList()      'Take limits the records shown
           End If
         End If
 
@@ -129,7 +129,7 @@ Public Class LKUserRightViewModelCollection
 
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
     ' Only the first entry with this ID is refreshed.
-    vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+    vmLK?.Where(Function(LK) LK.ID = ID).FirstOrDefault()?.LookupChanged("")
   End Sub
 #End Region
 End Class

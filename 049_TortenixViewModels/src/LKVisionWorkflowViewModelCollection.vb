@@ -25,9 +25,9 @@ Public Class LKVisionWorkflowViewModelCollection
                             ' case-insensitive prefix, so the filter "ins" matches
                             ' "Inspection". A Nothing filter or description throws here, and
                             ' the Catch turns that into Nothing.
-                            Return vmLK.Where(Function(x) x.VisionWorkflowDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                            Return vmLK.Where(Function(x) x.VisionWorkflowDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                         Else
-                            Return vmLK.Where(Function(x) x.VisionWorkflowDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
+                            Return vmLK.Where(Function(x) x.VisionWorkflowDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo).ToList()
                         End If
                     Else
                         If EnsembleViewModel.IncludeArchive Then
@@ -82,9 +82,9 @@ Public Class LKVisionWorkflowViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        ' ID must belong to an entry in vmLK, because LookupChanged is called on the match.
+        ' An ID that is not in vmLK is ignored.
         Dim LKUpdate As LKVisionWorkflowViewModel = Me.vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-        LKUpdate.LookupChanged("")
+        If LKUpdate IsNot Nothing Then LKUpdate.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)

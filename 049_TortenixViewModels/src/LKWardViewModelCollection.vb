@@ -27,9 +27,9 @@ Public Class LKWardViewModelCollection
                     If EnsembleViewModel.IncludeArchive Then
                         ' This is a case-insensitive prefix match on WardDsc. A Nothing LKFilter
                         ' or WardDsc throws here, so the property returns Nothing.
-                        Return vmLK.Where(Function(x) x.WardDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.WardDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     Else
-                        Return vmLK.Where(Function(x) x.WardDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
+                        Return vmLK.Where(Function(x) x.WardDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo).ToList()
                     End If
 
                 End If
@@ -82,8 +82,8 @@ Public Class LKWardViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
 
-        ' ID must exist in vmLK, because FirstOrDefault gives Nothing when no ward matches.
-        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        ' An ID that is not in vmLK is ignored.
+        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 

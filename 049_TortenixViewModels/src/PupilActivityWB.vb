@@ -369,6 +369,7 @@ Public Class PupilActivityWB
                     ' Example: terms of 10, 12 and 11 weeks give sessions 1 to 33, while LoopNo
                     ' restarts at 1 for each term.
                     SessionNo += 1
+                    DiaryDate = GetNextDateTime(DiaryDate, ActivityPlanYearViewModel.Frequency)
                 Else
                     Exit For
                 End If
@@ -383,17 +384,17 @@ Public Class PupilActivityWB
         Dim Rtn As Date = OrgDateTime
         Select Case Frequency
             Case "D"
-                Rtn.AddDays(1)
+                Rtn = Rtn.AddDays(1)
             Case "W"
-                Rtn.AddDays(7)
+                Rtn = Rtn.AddDays(7)
             Case "B"
-                Rtn.AddDays(7)
+                Rtn = Rtn.AddDays(7)
             Case "M"
-                Rtn.AddMonths(1)
+                Rtn = Rtn.AddMonths(1)
             Case "T"
-                Rtn.AddDays(1)
+                Rtn = Rtn.AddDays(1)
             Case Else
-                Rtn.AddDays(7)
+                Rtn = Rtn.AddDays(7)
         End Select
 
         Return Rtn
@@ -675,13 +676,14 @@ Public Class PupilActivityWB
                 If Venue IsNot Nothing Then
                     CentreID = Venue.CentreID
                 Else
-                    Dim CDataProxy As New CentreProxy
-                    Dim CReply = Await CDataProxy.CentreLookupAsync($"ContactName='{QuoteFilterValue(CentreName)}'", False)
-                    If Not CReply.Success Then
-                        ErrorAction("Cross Ref failed " & CReply.ErrorContext.Message)
-                        Return False
-                    End If
-                    If CReply.ModelList.Count > 0 Then CentreID = CReply.ModelList(0).CentreID
+                    Using CDataProxy As New CentreProxy
+                        Dim CReply = Await CDataProxy.CentreLookupAsync($"ContactName='{QuoteFilterValue(CentreName)}'", False)
+                        If Not CReply.Success Then
+                            ErrorAction("Cross Ref failed " & CReply.ErrorContext.Message)
+                            Return False
+                        End If
+                        If CReply.ModelList.Count > 0 Then CentreID = CReply.ModelList(0).CentreID
+                    End Using
                 End If
 
                 If CentreID = Nothing Then
@@ -1003,8 +1005,7 @@ Public Class PupilActivityWB
                     If Pack IsNot Nothing Then
                         Me.Package = Pack.Package
                         ' A package found here must already carry an invoice ID. Packages created
-                        ' in memory always get one below. For a server package without one, .Value
-                        ' throws and the row fails through the catch for Pupil Invoice.
+                        ' in memory always get one below.
                         Me.InvoiceTransID = Pack.InvoiceTransID.Value
                     Else
                         Dim PackDatProxy As New PackageProxy
@@ -1015,7 +1016,7 @@ Public Class PupilActivityWB
                         End If
                         If PackReply.ModelList.Count > 0 Then
                             Me.Package = PackReply.ModelList(0).Package
-                            Me.InvoiceTransID = PackReply.ModelList(0).InvoiceTransID.Value
+                            Me.InvoiceTransID = PackReply.ModelList(0).InvoiceTransID.GetValueOrDefault
                         End If
                     End If
                     If Me.Package = Nothing Then
@@ -1038,7 +1039,10 @@ Public Class PupilActivityWB
                     ' start of the academic year, not the pupil's FromDate.
                     If Me.InvoiceTransID = Nothing Then
                         Me.InvoiceTransID = Guid.NewGuid
-                        Pack.InvoiceTransID = Me.InvoiceTransID
+                        ' A package found on the server is not queued, so a header made for one
+                        ' that has none is not written onto it: each row for that pupil gets an
+                        ' invoice of its own.
+                        If Pack IsNot Nothing Then Pack.InvoiceTransID = Me.InvoiceTransID
                         NewInv = New ImportInvoice
                         NewInv.TransID = Me.InvoiceTransID
                         NewInv.InvoiceHeading = "Annual Fees"
@@ -1310,7 +1314,8 @@ Public Class PupilActivityWB
                             ValidatePupil.MedicalNotes = PupilRecord.MedicalNotes
                             ValidatePupil.ContactModel = Nothing
                             ValidatePupil.Contact1ID = PupilRecord.ParentID
-                            ValidatePupil.Contact1RelationshipType = PupilRecord.RelationshipType
+                            ' A row with no relationship leaves the relationship type unset.
+                            If PupilRecord.RelationshipType <> Guid.Empty Then ValidatePupil.Contact1RelationshipType = PupilRecord.RelationshipType
 
                             Reply = Await PupilProxy.UpdatePupilAsync(ValidatePupil, False)
                             If Not Reply.Success Then
@@ -1484,8 +1489,10 @@ Public Class PupilActivityWB
                     If ActPlan.TeacherID <> Guid.Empty Then TeacherList.Add(ActPlan.TeacherID, New List(Of UnAvailable))
 
                     ' Imported schedules have no room and an empty venue unavailability list. A
-                    ' teacher is included only when the row named one.
-                    Dim DiaryReply As ServerReplyContext = CreateSchedule(NewActivityPlanVM, NewActivityPlanYearVM, Parent.AcademicYearViewModel, ActPlan.ContactCategory, ActPlan.DayNo, ActPlan.StartTime, ActPlan.Duration, Nothing, ActPlan.VenueName, "", SessionList, TeacherList, VenueList)
+                    ' teacher is included only when the row named one. Validate numbers days from
+                    ' 1 (Sunday) with 0 for no day, while CreateSchedule takes 0 (Sunday) to 6 and
+                    ' -1 for no day, so one is taken off here.
+                    Dim DiaryReply As ServerReplyContext = CreateSchedule(NewActivityPlanVM, NewActivityPlanYearVM, Parent.AcademicYearViewModel, ActPlan.ContactCategory, ActPlan.DayNo - 1, ActPlan.StartTime, ActPlan.Duration, Nothing, ActPlan.VenueName, "", SessionList, TeacherList, VenueList)
                     If Not DiaryReply.Success Then
                         ErrorAction("Commit failed on Diary Create " & DiaryReply.ErrorContext.Message)
                         Return False
@@ -1607,13 +1614,16 @@ Public Class PupilActivityWB
         ' Create Invoice Line 
         If InvoiceTransID <> Nothing Then
             Dim DLILNo As Guid = Guid.NewGuid
+            ' Rows of one pupil can share an invoice, so the lines this import writes are counted
+            ' per invoice (in Parent.LinkModels, which lives as long as the import) and numbered
+            ' 1, 2, 3 ... in row order.
+            If Not Parent.LinkModels.ContainsKey("InvoiceLine") Then Parent.LinkModels.Add("InvoiceLine", New List(Of IImportLinkedList))
+            Parent.LinkModels("InvoiceLine").Add(New ImportInvoice With {.TransID = InvoiceTransID})
             Dim NewInvLine As New DLInvoiceLineModel
             With NewInvLine
                 .TransLineID = DLILNo
                 .TransID = InvoiceTransID
-                ' Every line written here has TransLineNo 1, including lines for several rows of
-                ' one pupil that share an invoice.
-                .TransLineNo = 1
+                .TransLineNo = Parent.LinkModels("InvoiceLine").Where(Function(x) CType(x, ImportInvoice).TransID = InvoiceTransID).Count
                 .VATCode = Parent.VatCode
                 .VATRate = 0
                 .Cost = 0
@@ -1644,7 +1654,7 @@ Public Class PupilActivityWB
         Dim ActivityPlanViewModel As ActivityPlanViewModel = Parent.ActivityPlanViewModelCollection.vmList.Where(Function(x) x.ActivityPlan = ActivityPlan).FirstOrDefault
         If ActivityPlanViewModel Is Nothing Then
             ActivityPlanViewModel = New ActivityPlanViewModel(Parent.ActivityPlanViewModelCollection, True, Nothing, Nothing)
-            Dim ActPlanReply As ServerReplyContext = Await ActivityPlanViewModel.GetItem(1)
+            Dim ActPlanReply As ServerReplyContext = Await ActivityPlanViewModel.GetItem(ActivityPlan, 1)
             If Not ActPlanReply.Success Then
                 ErrorAction("Commit failed reading activity plan " & ActPlanReply.ErrorContext.Message)
                 Return False
@@ -1658,14 +1668,17 @@ Public Class PupilActivityWB
 
         ' Diary Item
         Using DiaryProxy As New DiaryProxy
-            ' Each diary line of the plan year dated after FromDate gets a pupil-owned copy with
+            ' Each session of the plan year dated after FromDate gets one pupil-owned copy with
             ' the same session number, start time and sub-location.
             Dim DiaryReply As ServerModelListReplyContext(Of LKDiaryModel) = Await DiaryProxy.DiaryLookupByActivityPlanYearAsync(ActivityPlanYearViewModel.ActivityPlanYear, False)
             If Not DiaryReply.Success Then
                 ErrorAction("Commit failed reading diary " & DiaryReply.ErrorContext.Message)
                 Return False
             End If
+            Dim SessionsDone As New HashSet(Of Integer)
             For Each DiaryLine As LKDiaryModel In DiaryReply.ModelList
+                ' Venue, teacher and pupil entries share a SessionNo, so each session is taken once.
+                If Not SessionsDone.Add(DiaryLine.SessionNo) Then Continue For
                 Dim LocalDate As Date = DiaryLine.StartDateTime.Value.Date
                 ' Only sessions dated strictly after FromDate are copied to the pupil. A session
                 ' on the start date itself gets no pupil entry. Comparing against a Date? that is

@@ -117,6 +117,7 @@ Partial Public Class ResourceViewModel
                 ' ResourceGroup, so repeated binding reads stay cheap. With duplicate IDs, the
                 ' first match in list order wins.
                 If m_ResourceGroup_ResourceGroupLK Is Nothing OrElse m_ResourceGroup_ResourceGroupLK.ID <> ResourceGroup Then
+                    m_ResourceGroup_ResourceGroupLK = Nothing
                     For Each item As LKResourceGroupViewModel In ResourceGroupLK
                         If item.ID = ResourceGroup Then
                             m_ResourceGroup_ResourceGroupLK = item
@@ -477,6 +478,7 @@ Partial Public Class ResourceViewModel
                     ' The cache is refreshed the same way as for the group: only when empty or
                     ' pointing at a different ID.
                     If m_ResourceType_ResourceTypeLK Is Nothing OrElse m_ResourceType_ResourceTypeLK.ID <> ResourceType Then
+                        m_ResourceType_ResourceTypeLK = Nothing
                         For Each item As LKResourceTypeViewModel In ResourceTypeLK
                             If item.ID = ResourceType Then
                                 m_ResourceType_ResourceTypeLK = item
@@ -646,6 +648,7 @@ Partial Public Class ResourceViewModel
                     ' The cache is refreshed only when empty or pointing at a different location
                     ' ID.
                     If m_ResourceLocation_ResourceLocationLK Is Nothing OrElse m_ResourceLocation_ResourceLocationLK.ID <> ResourceLocation Then
+                        m_ResourceLocation_ResourceLocationLK = Nothing
                         For Each item As LKResourceLocationViewModel In ResourceLocationLK
                             If item.ID = ResourceLocation Then
                                 m_ResourceLocation_ResourceLocationLK = item

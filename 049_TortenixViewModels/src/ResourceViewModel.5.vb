@@ -58,6 +58,7 @@ Partial Public Class ResourceViewModel
         ' The cached category is reused until its ID no longer matches the selected group's
         ' ResourceCategory, so the lookup list is scanned again only after the group changes.
         If m_ResourceCategory_ResourceCategoryLK Is Nothing OrElse m_ResourceCategory_ResourceCategoryLK.ID <> ResourceGroup_ResourceGroupLK.ResourceCategory Then
+          m_ResourceCategory_ResourceCategoryLK = Nothing
           For Each category As LKResourceCategoryViewModel In ResourceCategoryLK
             If category.ID = ResourceGroup_ResourceGroupLK.ResourceCategory Then
               m_ResourceCategory_ResourceCategoryLK = category
@@ -161,8 +162,12 @@ Partial Public Class ResourceViewModel
     MyBase.PropertyModified(PropertyName, OldValue, SetModified)
     Select Case PropertyName
       Case "ResourceGroup"
-        ' A new group can mean a new category, and the category decides the description label.
+        ' A new group can mean a new category, and the category decides the description label
+        ' and which category-based fields are visible.
         RaisePropertyChanged("ResourceDsc_Label")
+        For Each visibleName As String In {"Variation", "Accessories", "Make", "Model", "Supplier", "SuppliersInvoiceNo", "OrderNo", "OriginalValue", "CurrentValue", "InsuranceValue", "InsuranceRef", "DateLastTested", "Quantity", "QuantityAvailable"}
+          RaisePropertyChanged(visibleName & "_Visible")
+        Next
       Case "DisposedOfReason"
         ' DisposedOfDate visibility depends on DisposedOfReason, so the bound view has to
         ' re-query it.

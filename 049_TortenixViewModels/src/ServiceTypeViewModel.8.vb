@@ -159,6 +159,7 @@ Partial Public Class ServiceTypeViewModel
                 ' scanned only on first read or after the key has changed, for example when
                 ' another record is loaded.
                 If (m_EmailTemplateWaitingList_EmailTemplateLK Is Nothing) OrElse (m_EmailTemplateWaitingList_EmailTemplateLK.ID <> EmailTemplateWaitingList) Then
+                    m_EmailTemplateWaitingList_EmailTemplateLK = Nothing
                     ' Linear scan in list order. The first item with a matching ID wins, so
                     ' duplicate IDs resolve to the earliest entry.
                     For Each l In EmailTemplateLK
@@ -363,6 +364,7 @@ Partial Public Class ServiceTypeViewModel
             If EmailTemplateWaitingListInvitation.HasValue AndAlso EmailTemplateLK IsNot Nothing Then
                 ' The scan runs only when the cached item no longer matches the key.
                 If (m_EmailTemplateWaitingListInvitation_EmailTemplateLK Is Nothing) OrElse (m_EmailTemplateWaitingListInvitation_EmailTemplateLK.ID <> EmailTemplateWaitingListInvitation) Then
+                    m_EmailTemplateWaitingListInvitation_EmailTemplateLK = Nothing
                     For Each l In EmailTemplateLK
                         If l.ID = EmailTemplateWaitingListInvitation Then
                             m_EmailTemplateWaitingListInvitation_EmailTemplateLK = l
@@ -553,6 +555,7 @@ Partial Public Class ServiceTypeViewModel
             If EmailTemplateStudyOffer.HasValue AndAlso EmailTemplateLK IsNot Nothing Then
                 ' The scan runs only when the cached item no longer matches the key.
                 If (m_EmailTemplateStudyOffer_EmailTemplateLK Is Nothing) OrElse (m_EmailTemplateStudyOffer_EmailTemplateLK.ID <> EmailTemplateStudyOffer) Then
+                    m_EmailTemplateStudyOffer_EmailTemplateLK = Nothing
                     For Each l In EmailTemplateLK
                         If l.ID = EmailTemplateStudyOffer Then
                             m_EmailTemplateStudyOffer_EmailTemplateLK = l

@@ -703,6 +703,7 @@ Partial Public Class StudyItemViewModel
                 ' The cached entry is reused while its ID still equals LedgerCode. Otherwise the
                 ' active list is scanned and the first entry with a matching ID is cached.
                 If m_LedgerCode_LedgerCodeLK Is Nothing OrElse m_LedgerCode_LedgerCodeLK.ID <> Me.LedgerCode Then
+                    m_LedgerCode_LedgerCodeLK = Nothing
                     If Not Me.ParentCollection Is Nothing Then
                         For Each LK As LKLedgerCodeViewModel In Me.ParentCollection.LedgerCodeLK
                             If LK.ID = Me.LedgerCode Then
@@ -881,9 +882,12 @@ Partial Public Class StudyItemViewModel
          Select Case PropertyName
              ' case can return lookup label messages
             Case "LedgerCode"
-                ' A new LedgerCode can point to another lookup entry, so the reference shown
-                ' through it is refreshed.
+                ' A new LedgerCode can point to another lookup entry, so the fields shown
+                ' through it are refreshed.
                 Me.RaisePropertyChanged("LedgerCode_LedgerCodeRef")
+                Me.RaisePropertyChanged("LedgerCode_DisplayName")
+                Me.RaisePropertyChanged("LedgerCode_LedgerCodeDsc")
+                Me.RaisePropertyChanged("LedgerCode_Archive")
     'TemplateSection Property change
     'TemplateSection Custom PropertyModified begin
     'TemplateSection Custom PropertyModified end
@@ -1022,10 +1026,9 @@ Partial Public Class StudyItemViewModel
         If Me.LookupsLoaded Then Return True
         Me.LookupsLoaded = True
         Dim StudyProxy As New StudyProxy
-        ' ConfigureAwait(False) lets the rest of this method continue off the caller's context.
-        ' The lookup assignments and change notifications below may then be raised from a
-        ' thread-pool thread.
-        Dim StudyFetch As ServerLKModelListReplyContext(Of LKStudyModel) = Await StudyProxy.StudyLookupAsync("", False).ConfigureAwait(False)
+        ' Without ConfigureAwait the rest of this method, including the lookup assignments and
+        ' change notifications, resumes on the caller's synchronization context.
+        Dim StudyFetch As ServerLKModelListReplyContext(Of LKStudyModel) = Await StudyProxy.StudyLookupAsync("", False)
         Dim StudyVMList As New System.Collections.Generic.List(Of LKStudyViewModel)
         ' On failure the list is replaced with an empty one rather than left as Nothing, so
         ' AvailableStudyLK returns an empty list.
@@ -1046,7 +1049,7 @@ Partial Public Class StudyItemViewModel
         Me.RaisePropertyChanged("Study_DisplayName")
 
         Dim LedgerCodeProxy As New LedgerCodeProxy
-        Dim LedgerCodeFetch As ServerLKModelListReplyContext(Of LKLedgerCodeModel) = Await LedgerCodeProxy.LedgerCodeLookupAsync("", False).ConfigureAwait(False)
+        Dim LedgerCodeFetch As ServerLKModelListReplyContext(Of LKLedgerCodeModel) = Await LedgerCodeProxy.LedgerCodeLookupAsync("", False)
         Dim LedgerCodeVMList As New System.Collections.Generic.List(Of LKLedgerCodeViewModel)
         If LedgerCodeFetch.Success Then
             For Each Item As LKLedgerCodeModel In LedgerCodeFetch.ModelList

@@ -67,15 +67,15 @@ Partial Public Class TeacherContractYearAllowanceViewModelCollection
         ' A new ViewModel is created around a new Model. The user will then enter details about 
         ' the new object. 
         Dim NewTeacherContractYearAllowanceViewModel As New TeacherContractYearAllowanceViewModel(Me, True)
-        ' RefreshModifiedItem finds items by this ID, so it holds the model's Allowance value.
-        NewTeacherContractYearAllowanceViewModel.ID = TeacherContractYearAllowanceModel.Allowance
+        ' RefreshModifiedItem finds items by this ID, so it holds the model's own ID value.
+        NewTeacherContractYearAllowanceViewModel.ID = TeacherContractYearAllowanceModel.TeacherContractYearAllowance
         NewTeacherContractYearAllowanceViewModel.ItemModelBase = TeacherContractYearAllowanceModel
 
         Return NewTeacherContractYearAllowanceViewModel
     End Function
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        vmList.Where(Function(x) x.ID = ID).FirstOrDefault.RaisePropertyChanged("")
+        vmList.Where(Function(x) x.ID = ID).FirstOrDefault?.RaisePropertyChanged("")
     End Sub
 
     Public Sub IncrementUpdateStages()
