@@ -17,23 +17,22 @@ Partial Public Class AuditionApplicantViewModel
         If Value Then
           ' This runs on the calling thread, and the setter returns before the load finishes.
           ' Collapsing does not clear loaded items.
-          LoadAuditionItemsOnExpand()
+          Dim StartLoad As Action = Async Sub()
+            If m_AuditionItemsLoading Then Return
+            m_AuditionItemsLoading = True
+            Try
+              Dim ctx = Await LoadLKAuditionApplicantItemsAsync()
+            Finally
+              m_AuditionItemsLoading = False
+            End Try
+          End Sub
+          StartLoad()
         End If
       End If
     End Set
   End Property
 
   Private m_AuditionItemsLoading As Boolean
-
-  Private Async Sub LoadAuditionItemsOnExpand()
-    If m_AuditionItemsLoading Then Return
-    m_AuditionItemsLoading = True
-    Try
-      Await LoadLKAuditionApplicantItemsAsync()
-    Finally
-      m_AuditionItemsLoading = False
-    End Try
-  End Sub
 
   Public Overrides Async Sub TabIndexChanged(NewTabIndex As Integer)
     Select Case NewTabIndex

@@ -59,14 +59,13 @@ Partial Public Class ExamSessionApplicantViewModel
 
                 ' The load is started without being awaited, so the setter returns
                 ' before the item arrives.
-                Me.LoadExamSessionApplicantOnExpand()
+                Dim StartLoad As Action = Async Sub()
+                                              Dim svrContext = Await LoadExamSessionApplicantAsync()
+                                          End Sub
+                StartLoad()
             End If
         End Set
     End Property
-
-    Private Async Sub LoadExamSessionApplicantOnExpand()
-        Await LoadExamSessionApplicantAsync()
-    End Sub
 
     Private m_ExamSessionApplicantLoad As System.Threading.Tasks.TaskCompletionSource(Of ServerReplyContext)
 

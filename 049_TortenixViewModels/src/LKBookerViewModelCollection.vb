@@ -19,7 +19,24 @@ Public Class LKBookerViewModelCollection
                             ' Fire-and-forget load: this read still returns Nothing, and the later
                             ' change notification makes bindings read the property again once vmLK
                             ' is filled.
-                            Dim _load As Task = LoadFilteredLookupAsync()
+                            Dim StartLoad As Func(Of Task) = Async Function()
+                                                                 m_LoadingFilter = LKFilter
+                                                                 ' The load yields first, so the read that started it returns before the list is
+                                                                 ' filled, and the change notice below comes after that read.
+                                                                 Await Task.Yield()
+                                                                 Try
+                                                                     ' Doubling single quotes keeps the typed text inside the
+                                                                     ' string literal; the pattern matches contact names that
+                                                                     ' start with the filter.
+                                                                     Await LoadLookupItemsAsync("ContactName like '" & m_LoadingFilter.Replace("'", "''") & "%'", False)
+                                                                 Finally
+                                                                     Dim _filter As String = m_LoadingFilter
+                                                                     m_LoadingFilter = Nothing
+                                                                     If _filter <> LKFilter Then vmLK = Nothing
+                                                                 End Try
+                                                                 RaisePropertyChanged("vmFilteredLK")
+                                                             End Function
+                            Dim _load As Task = StartLoad()
                         End If
                     End If
                     Return Nothing
@@ -44,24 +61,6 @@ Public Class LKBookerViewModelCollection
     End Property
 
     Private m_LoadingFilter As String
-
-    Private Async Function LoadFilteredLookupAsync() As Task
-        m_LoadingFilter = LKFilter
-        ' The load yields first, so the read that started it returns before the list is
-        ' filled, and the change notice below comes after that read.
-        Await Task.Yield()
-        Try
-            ' Doubling single quotes keeps the typed text inside the
-            ' string literal; the pattern matches contact names that
-            ' start with the filter.
-            Await LoadLookupItemsAsync("ContactName like '" & m_LoadingFilter.Replace("'", "''") & "%'", False)
-        Finally
-            Dim _filter As String = m_LoadingFilter
-            m_LoadingFilter = Nothing
-            If _filter <> LKFilter Then vmLK = Nothing
-        End Try
-        RaisePropertyChanged("vmFilteredLK")
-    End Function
 
     Private m_vmLK As ObservableCollection(Of LKBookerViewModel)
     Public Property vmLK As ObservableCollection(Of LKBookerViewModel)
