@@ -23,7 +23,7 @@ Public Class LKHireViewModelCollection
                     Return Nothing
                 End If
                 Dim FilteredLK As IEnumerable(Of LKHireViewModel) = GetFilteredLKList()
-                If FilteredLK IsNot Nothing Then Return DirectCast(FilteredLK, IEnumerable(Of LKHireViewModel))
+                If FilteredLK IsNot Nothing Then Return FilteredLK
                 If XperiosViewModel.IncludeArchive Then Return VMLK.Take(XperiosViewModel.LookupTakeNo)
                 Return VMLK.Where(Function(x) Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
             Catch ex As Exception
