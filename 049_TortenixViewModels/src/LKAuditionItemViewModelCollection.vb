@@ -18,8 +18,9 @@ Public Class LKAuditionItemViewModelCollection
                     ' LoadFilteredItemsAsync raises the change so the binding reads again.
                     If Not LoadLargeTableLKRecords() Then
                         If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
-                            m_LoadingFilter = LKFilter
-                            Task.Run(AddressOf LoadFilteredItemsAsync).ConfigureAwait(False)
+                            Dim Filter As String = LKFilter
+                            m_LoadingFilter = Filter
+                            Task.Run(Function() LoadFilteredItemsAsync(Filter)).ConfigureAwait(False)
                         End If
                     End If
                     Return Nothing
@@ -93,10 +94,9 @@ Public Class LKAuditionItemViewModelCollection
         vmLK = Nothing
     End Sub
 
-    Private Async Function LoadFilteredItemsAsync() As Task
+    Private Async Function LoadFilteredItemsAsync(Filter As String) As Task
         'previously called GetDBItems
         'updated 29-Oct-20
-        Dim Filter As String = If(m_LoadingFilter, LKFilter)
         Try
             Await LoadLookupItemsAsync(String.Concat("AuditionItemDsc like '", Filter.Replace("'", "''"), "%'"), False)
         Finally
