@@ -27,8 +27,9 @@ Public Class LKPupilSchoolViewModelCollection
                         If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
                             ' The getter does not wait; LoadLKItems raises vmFilteredLK when done
                             ' so bindings read it again.
-                            m_LoadingFilter = LKFilter
-                            Task.Run(AddressOf LoadLKItems).ConfigureAwait(False)
+                            Dim Filter As String = LKFilter
+                            m_LoadingFilter = Filter
+                            Task.Run(Function() LoadLKItems(Filter)).ConfigureAwait(False)
                         End If
                     End If
                     Return Nothing
@@ -90,10 +91,9 @@ Public Class LKPupilSchoolViewModelCollection
         vmLK = Nothing
     End Sub
 
-    Private Async Function LoadLKItems() As Task
+    Private Async Function LoadLKItems(Filter As String) As Task
         ' Doubling apostrophes keeps the filter inside the quoted literal and matches SchoolIDs
         ' starting with it, e.g. O'B becomes 'O''B%'.
-        Dim Filter As String = If(m_LoadingFilter, LKFilter)
         Try
             Await LoadLookupItemsAsync("SchoolID like '" & Filter.Replace("'", "''") & "%'")
         Finally
