@@ -22,8 +22,9 @@ Public Class LKDLInvoiceViewModelCollection
                         ' three on, the load runs in the background and the getter returns Nothing
                         ' until vmFilteredLK is raised again.
                         If LKFilter.Length >= 3 AndAlso LKFilter <> m_LoadingFilter Then
-                            m_LoadingFilter = LKFilter
-                            Task.Run(AddressOf LoadBigList).ConfigureAwait(False)
+                            Dim filter As String = LKFilter
+                            m_LoadingFilter = filter
+                            Task.Run(Function() LoadBigList(filter)).ConfigureAwait(False)
                         End If
                     End If
                     Return Nothing
@@ -80,10 +81,9 @@ Public Class LKDLInvoiceViewModelCollection
         ' Clearing the list makes the next read of vmFilteredLK load again for the new filter.
         vmLK = Nothing
     End Sub
-    Private Async Function LoadBigList() As Task
+    Private Async Function LoadBigList(filter As String) As Task
         ' Single quotes in the filter are doubled so it stays inside the quoted literal; the
         ' trailing % matches invoice numbers starting with the filter.
-        Dim filter As String = LKFilter
         Try
             Await LoadLookupItemsAsync("TransNo like '" & Replace(filter, "'", "''") & "%'")
             ' A load for an older filter that finishes last clears the list so the current filter loads again.
