@@ -114,5 +114,16 @@ Public Class ImportModelBase
         Return Await Task.FromResult(True)
     End Function
 
+    ''' <summary>
+    ''' Numbers the invoice lines an import writes. Rows of one pupil can share an invoice, so the
+    ''' lines are counted per invoice (in Parent.LinkModels, which lives as long as the import):
+    ''' each call counts one more line for InvoiceTransID and returns 1, 2, 3 ... in row order.
+    ''' </summary>
+    Protected Shared Function NextInvoiceLineNo(Parent As DataImportViewModel, InvoiceTransID As Guid) As Integer
+        If Not Parent.LinkModels.ContainsKey("InvoiceLine") Then Parent.LinkModels.Add("InvoiceLine", New List(Of IImportLinkedList))
+        Parent.LinkModels("InvoiceLine").Add(New ImportInvoice With {.TransID = InvoiceTransID})
+        Return Parent.LinkModels("InvoiceLine").Where(Function(x) CType(x, ImportInvoice).TransID = InvoiceTransID).Count
+    End Function
+
 
 End Class

@@ -1614,16 +1614,12 @@ Public Class PupilActivityWB
         ' Create Invoice Line 
         If InvoiceTransID <> Nothing Then
             Dim DLILNo As Guid = Guid.NewGuid
-            ' Rows of one pupil can share an invoice, so the lines this import writes are counted
-            ' per invoice (in Parent.LinkModels, which lives as long as the import) and numbered
-            ' 1, 2, 3 ... in row order.
-            If Not Parent.LinkModels.ContainsKey("InvoiceLine") Then Parent.LinkModels.Add("InvoiceLine", New List(Of IImportLinkedList))
-            Parent.LinkModels("InvoiceLine").Add(New ImportInvoice With {.TransID = InvoiceTransID})
             Dim NewInvLine As New DLInvoiceLineModel
             With NewInvLine
                 .TransLineID = DLILNo
                 .TransID = InvoiceTransID
-                .TransLineNo = Parent.LinkModels("InvoiceLine").Where(Function(x) CType(x, ImportInvoice).TransID = InvoiceTransID).Count
+                ' Rows of one pupil can share an invoice, so the lines are numbered per invoice.
+                .TransLineNo = NextInvoiceLineNo(Parent, InvoiceTransID)
                 .VATCode = Parent.VatCode
                 .VATRate = 0
                 .Cost = 0

@@ -1409,16 +1409,12 @@ SkipSchedule:
         ' ChargeName.
         If Me.InvoiceTransID <> Guid.Empty Then
             Dim TLID As Guid = Guid.NewGuid
-            ' Rows of one pupil can share an invoice, so the lines this import writes are counted
-            ' per invoice (in Parent.LinkModels, which lives as long as the import) and numbered
-            ' 1, 2, 3 ... in row order.
-            If Not Parent.LinkModels.ContainsKey("InvoiceLine") Then Parent.LinkModels.Add("InvoiceLine", New List(Of IImportLinkedList))
-            Parent.LinkModels("InvoiceLine").Add(New ImportInvoice With {.TransID = Me.InvoiceTransID})
             Dim ILModel As New DLInvoiceLineModel
             With ILModel
                 .TransLineID = TLID
                 .TransID = Me.InvoiceTransID
-                .TransLineNo = Parent.LinkModels("InvoiceLine").Where(Function(x) CType(x, ImportInvoice).TransID = Me.InvoiceTransID).Count
+                ' Rows of one pupil can share an invoice, so the lines are numbered per invoice.
+                .TransLineNo = NextInvoiceLineNo(Parent, Me.InvoiceTransID)
                 .VATCode = Parent.VatCode
                 .VATRate = 0
                 .Cost = 0

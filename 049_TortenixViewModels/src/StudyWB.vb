@@ -1027,12 +1027,8 @@ Public Class StudyWB
             Dim ln As New DLInvoiceLineModel
             ln.TransLineID = id
             ln.TransID = Me.InvoiceTransID
-            ' Rows of one pupil can share an invoice, so the lines this import writes are counted
-            ' per invoice (in Parent.LinkModels, which lives as long as the import) and numbered
-            ' 1, 2, 3 ... in row order.
-            If Not Parent.LinkModels.ContainsKey("InvoiceLine") Then Parent.LinkModels.Add("InvoiceLine", New List(Of IImportLinkedList))
-            Parent.LinkModels("InvoiceLine").Add(New ImportInvoice With {.TransID = Me.InvoiceTransID})
-            ln.TransLineNo = Parent.LinkModels("InvoiceLine").Where(Function(x) CType(x, ImportInvoice).TransID = Me.InvoiceTransID).Count
+            ' Rows of one pupil can share an invoice, so the lines are numbered per invoice.
+            ln.TransLineNo = NextInvoiceLineNo(Parent, Me.InvoiceTransID)
             ln.VATCode = Parent.VatCode
             ' VAT and cost are zero, so the line total equals the outstanding balance, e.g.
             ' 120.00 goods, 0.00 VAT.
