@@ -1047,12 +1047,8 @@ Public Class GroupWB
             LineRec.TransLineID = InvoiceLineID
             LineRec.TransID = InvoiceTransID
             ' Each membership adds its own line, with no VAT. Rows of one pupil can share an
-            ' invoice, so the lines this import writes are counted per invoice (in
-            ' Parent.LinkModels, which lives as long as the import) and numbered 1, 2, 3 ... in
-            ' row order.
-            If Not Parent.LinkModels.ContainsKey("InvoiceLine") Then Parent.LinkModels.Add("InvoiceLine", New List(Of IImportLinkedList))
-            Parent.LinkModels("InvoiceLine").Add(New ImportInvoice With {.TransID = InvoiceTransID})
-            LineRec.TransLineNo = Parent.LinkModels("InvoiceLine").Where(Function(x) CType(x, ImportInvoice).TransID = InvoiceTransID).Count
+            ' invoice, so the lines are numbered per invoice.
+            LineRec.TransLineNo = NextInvoiceLineNo(Parent, InvoiceTransID)
             LineRec.VATCode = Parent.VatCode
             LineRec.VATRate = 0F
             LineRec.Cost = 0D

@@ -1081,12 +1081,8 @@ Public Class InstrumentWB
           Dim hbl As New Models.DLInvoiceLineModel
           hbl.TransLineID = rblid
           hbl.TransID = InvoiceTransID
-          ' Rows of one pupil can share an invoice, so the lines this import writes are counted
-          ' per invoice (in Parent.LinkModels, which lives as long as the import) and numbered
-          ' 1, 2, 3 ... in row order.
-          If Not Parent.LinkModels.ContainsKey("InvoiceLine") Then Parent.LinkModels.Add("InvoiceLine", New List(Of IImportLinkedList))
-          Parent.LinkModels("InvoiceLine").Add(New ImportInvoice With {.TransID = InvoiceTransID})
-          hbl.TransLineNo = Parent.LinkModels("InvoiceLine").Where(Function(x) CType(x, ImportInvoice).TransID = InvoiceTransID).Count
+          ' Rows of one pupil can share an invoice, so the lines are numbered per invoice.
+          hbl.TransLineNo = NextInvoiceLineNo(Parent, InvoiceTransID)
           hbl.VATCode = Parent.VatCode
           hbl.VATRate = 0
           hbl.Cost = OutstandingBalance
