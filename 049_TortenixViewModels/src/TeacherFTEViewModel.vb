@@ -455,6 +455,7 @@ Public Class TeacherFTEViewModel
             ' The cached lookup is reused while its ID still matches TeacherID. Otherwise the list
             ' is searched in order and the first match is kept.
             If m_TeacherID_TeacherLK Is Nothing OrElse m_TeacherID_TeacherLK.ID <> TeacherID Then
+                m_TeacherID_TeacherLK = Nothing
                 'Find the required Look up value
                 For Each rec In TeacherLK
                     If rec.ID = TeacherID Then
