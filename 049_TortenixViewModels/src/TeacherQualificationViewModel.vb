@@ -449,9 +449,10 @@ Public Class TeacherQualificationViewModel
             Else
                 ' The cached match is reused while its ID still equals TeacherID. A changed
                 ' TeacherID, or an empty cache, triggers a linear scan of TeacherLK in list order,
-                ' and the first teacher with that ID wins. With an empty cache and no match,
+                ' and the first teacher with that ID wins. With no match,
                 ' Nothing is returned.
                 If m_TeacherID_TeacherLK Is Nothing OrElse m_TeacherID_TeacherLK.ID <> Me.TeacherID Then
+                    m_TeacherID_TeacherLK = Nothing
                     For Each LK As LKTeacherViewModel In Me.TeacherLK
                         If LK.ID = Me.TeacherID Then
                             m_TeacherID_TeacherLK = LK
