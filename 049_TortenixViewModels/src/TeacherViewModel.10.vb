@@ -73,8 +73,9 @@ Partial Public Class TeacherViewModel
 
             ' The flag is set before the first await. A call made while this one is still
             ' loading returns True at once with the lists not yet filled. If any lookup
-            ' throws, the flag stays set and later calls will not retry.
+            ' throws, the flag is cleared so a later call loads again.
             Me.LookupsLoaded = True
+            Try
 
 
             Dim AreaProxy As New DataProxy.AreaProxy
@@ -194,6 +195,10 @@ Partial Public Class TeacherViewModel
             RaisePropertyChanged(NameOf(JobRole_DisplayName))
             RaisePropertyChanged(NameOf(JobRole_DisplayName))
 
+            Catch
+                Me.LookupsLoaded = False
+                Throw
+            End Try
         End If
         ' Returns True whether or not any lookup reply succeeded. A failed reply shows up only
         ' as an empty list.
