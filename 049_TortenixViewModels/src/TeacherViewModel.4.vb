@@ -618,6 +618,7 @@ Partial Public Class TeacherViewModel
       ' The cached item is reused only while its ID still equals Area. Otherwise AreaLK is
       ' scanned for the first item with that ID.
       If m_Area_AreaLK Is Nothing OrElse m_Area_AreaLK.ID <> Area Then
+        m_Area_AreaLK = Nothing
 
         For Each itm As LKAreaViewModel In AreaLK
           If itm.ID = Area Then
