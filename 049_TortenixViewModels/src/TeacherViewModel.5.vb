@@ -26,6 +26,7 @@ Partial Public Class TeacherViewModel
           ' The cached entry is reused only while its ID still equals Faculty. Any change made
           ' to Faculty directly forces a fresh scan instead of returning the earlier faculty.
           If m_Faculty_FacultyLK Is Nothing OrElse m_Faculty_FacultyLK.ID <> Me.Faculty Then
+            m_Faculty_FacultyLK = Nothing
             ' This is a linear scan that stops at the first matching ID, so if IDs repeat in the
             ' list the earliest entry wins.
             For Each obj As LKFacultyViewModel In Me.FacultyLK
