@@ -279,7 +279,7 @@ Partial Public Class TeacherViewModel
     End Property
     ''' <summary>
     ''' The property type is Boolean, but the source expression uses ?. and can be Nothing when no
-    ''' record is attached.
+    ''' record is attached; that reads as False.
     ''' </summary>
     <VSEditor("tblTeacher", "VisionModerator")>
     Public ReadOnly Property LineManager_VisionModerator As Boolean
@@ -288,7 +288,7 @@ Partial Public Class TeacherViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             End If
-            Return Me.LineManager_TeacherLK?.VisionModerator
+            Return If(Me.LineManager_TeacherLK?.VisionModerator, False)
         End Get
     End Property
     Public ReadOnly Property LineManager_VisionModerator_Label As String
@@ -325,7 +325,7 @@ Partial Public Class TeacherViewModel
             If Bootstrapper.isDesignMode Then
                 Return False
             End If
-            Return Me.LineManager_TeacherLK?.VisionAdministrator
+            Return If(Me.LineManager_TeacherLK?.VisionAdministrator, False)
         End Get
     End Property
     Public ReadOnly Property LineManager_VisionAdministrator_Label As String
