@@ -57,9 +57,13 @@ Partial Public Class TeacherViewModel
             Select Case UserCodeCheckVisibility("LineManager_FirstName")
                 Case TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                Case TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
+                        If Me.LineManager_FirstName = "" Then Return False
+                    End If
+                    Return True
             End Select
             Return False
         End Get
