@@ -205,7 +205,7 @@ Public Class TortenixFormItemViewModel
             S = "Text Box Multi Line"
           Case 5
 
-            S = "Date Value"
+            S = "Date"
           Case 6
 
             S = "Email"
@@ -214,7 +214,7 @@ Public Class TortenixFormItemViewModel
             S = "CheckBox"
           Case 8
 
-            S = "CheckBox And Text"
+            S = "CheckBox and Text"
           Case 9
 
             S = "Dropdown"
@@ -1312,16 +1312,15 @@ Public Class TortenixFormItemViewModel
 
     Select Case PropertyName
 
-      ' ParentCollection is used without a check, so changing Label, the type or SequenceNo on
-      ' an item with no parent collection throws NullReferenceException. A Label or type change
+      ' An item with no parent collection skips these notifications. A Label or type change
       ' rebuilds the collection's list.
       Case "Label", "TortenixFormItemType"
-        Me.ParentCollection.RefreshCollectionList()
+        Me.ParentCollection?.RefreshCollectionList()
 
       ' Only the ordered view is notified here; the shuffle methods raise vmFilteredList
       ' themselves.
       Case "SequenceNo"
-        Me.ParentCollection.RaisePropertyChanged("vmFilteredListOrdered")
+        Me.ParentCollection?.RaisePropertyChanged("vmFilteredListOrdered")
 
     End Select
   End Sub
@@ -1356,10 +1355,9 @@ Public Class TortenixFormItemViewModel
         ' all at 4 can become 5, 6 and 7. The sum is an Integer, and narrowing it back to Byte
         ' above 255 throws OverflowException.
         Dim newseq As Integer = 1
-        ' The Where filter is evaluated lazily, so each element is compared with Me.SequenceNo
-        ' as it stands when that element is tested. Once this item is renumbered inside the
-        ' loop, later elements are matched against its new number.
-        For Each Item In Me.ParentCollection.vmFilteredList.Where(Function(x) x.SequenceNo = Me.SequenceNo)
+        ' Each element is compared with the number this item had before the shuffle, so every
+        ' tied item is renumbered.
+        For Each Item In Me.ParentCollection.vmFilteredList.Where(Function(x) x.SequenceNo = oldvalue).ToList()
           Item.SequenceNo = Item.SequenceNo + newseq
           newseq += 1
         Next
@@ -1417,7 +1415,8 @@ Public Class TortenixFormItemViewModel
     ' again.
     If TempReply.Success Then
       ItemModel.ValidFormula_Read = True
-      ItemModel.ValidFormula = TempReply.ReplyObject
+      ' A formula the user has already edited is kept.
+      If Not ItemModel.ValidFormula_Modified Then ItemModel.ValidFormula = TempReply.ReplyObject
       RaisePropertyChanged("ValidFormula")
       RaisePropertyChanged("ValidFormula_Visible")
       ' SetModified is False, so loading the formula from the server is not recorded as an edit.
@@ -1530,9 +1529,18 @@ Public Class TortenixFormItemViewModel
       TempLK.MinValue = MinValue
       TempLK.MaxValue = MaxValue
       TempLK.ValidRegex = ValidRegex
-      ' Reading ValidFormula can start a lazy server read. If the formula is not loaded yet, the
-      ' value copied is whatever the model holds at this moment.
-      TempLK.ValidFormula = ValidFormula
+      ' A formula that is neither loaded nor edited is fetched from the server before it is
+      ' copied. If that fetch fails, the error is shown and nothing is sent.
+      If ItemModel.ValidFormula_Read OrElse ItemModel.ValidFormula_Modified Then
+        TempLK.ValidFormula = ValidFormula
+      Else
+        Dim FormulaReply As ServerObjectReplyContext(Of String) = Await TortenixFormItemProxy.GetTortenixFormItemValidFormulaAsync(TortenixFormItem, False)
+        If Not FormulaReply.Success Then
+          DisplayErrorMessage("Get TortenixFormItem ValidFormula", FormulaReply.ErrorContext, Nothing)
+          Exit Function
+        End If
+        TempLK.ValidFormula = FormulaReply.ReplyObject
+      End If
       TempLK.MaxChar = MaxChar
       TempLK.MinChar = MinChar
 
