@@ -265,7 +265,7 @@ Partial Public Class TuitionApplicantViewModel
       ' re-raised. ParentCollection and its ParentRecordCardViewModel must be set, or the
       ' toolbar refresh fails.
       If Me.ChangePropertyValue(Of Boolean)(m_EditTuition, value) Then
-        RaisePropertyChanged("EditGroupMember")
+        RaisePropertyChanged("EditTuition")
         RaisePropertyChanged("Status_Visible")
         RaisePropertyChanged("Subject_Visible")
         RaisePropertyChanged("Part_Visible")
