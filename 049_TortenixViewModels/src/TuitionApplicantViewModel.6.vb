@@ -118,9 +118,9 @@ Partial Public Class TuitionApplicantViewModel
         Get
             If Tortenix.Core.ViewModels.Bootstrapper.isDesignMode Then Return False
 
-            ' The ?. operator gives Nothing when no record is cached. That Nothing is then
-            ' converted to this property's non-nullable Boolean type.
-            Return Booker_BookerLK?.Individual
+            ' The ?. operator gives Nothing when no record is cached. In that case the property
+            ' returns False.
+            Return If(Booker_BookerLK?.Individual, False)
         End Get
     End Property
 
@@ -159,9 +159,9 @@ Partial Public Class TuitionApplicantViewModel
             ' booker record.
             If Tortenix.Core.ViewModels.Bootstrapper.isDesignMode Then Return 1
 
-            ' The ?. operator gives Nothing when no record is cached. That Nothing is then
-            ' converted to this property's non-nullable Integer type.
-            Return Booker_BookerLK?.ContactCategory
+            ' The ?. operator gives Nothing when no record is cached. In that case the property
+            ' returns 0.
+            Return If(Booker_BookerLK?.ContactCategory, 0)
         End Get
     End Property
 
