@@ -327,7 +327,7 @@ Public Class TuitionApplicantViewModelCollection
   Public Property ContactTagLK As List(Of LKContactTagViewModel)
     Get
       If IsDependancyViewModel Then
-        Return ParentRecordCardViewModel.GetValue(Of List(Of LKContactTagViewModel))(NameOf(ContactTagLK))
+        Return If(ParentRecordCardViewModel.GetValue(Of List(Of LKContactTagViewModel))(NameOf(ContactTagLK)), m_ContactTagLK)
       Else
         Return m_ContactTagLK
       End If
