@@ -669,6 +669,7 @@ Partial Public Class TuitionBillingViewModel
                            Me.m_TuitionApplicant_TuitionApplicantLK.ID <> Me.TuitionApplicant Then
 
           'Run Asynchronously, pulling back the record and setting the Parent lookup object
+          Dim UIContext = System.Threading.SynchronizationContext.Current
           Task.Run(Async Function()
                      'Take a copy of the current ParentID to catch if it changes during the thread operation
                      Dim TmpTuitionApplicant = Me.TuitionApplicant
@@ -678,7 +679,13 @@ Partial Public Class TuitionBillingViewModel
                      Dim LK As LKTuitionApplicantViewModel = If(Reply.Success, New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = Reply.Model}, Nothing)
 
                      'Then check if the ID has changed while this Async call has been processing (only set the result if it hasn't changed)
-                     If TmpTuitionApplicant = Me.TuitionApplicant Then Me.TuitionApplicant_TuitionApplicantLK = LK
+                     If UIContext Is Nothing Then
+                       If TmpTuitionApplicant = Me.TuitionApplicant Then ApplyTuitionApplicantLK(LK)
+                     Else
+                       UIContext.Post(Sub(state)
+                                        If TmpTuitionApplicant = Me.TuitionApplicant Then ApplyTuitionApplicantLK(LK)
+                                      End Sub, Nothing)
+                     End If
                    End Function)
 
         End If
@@ -686,7 +693,7 @@ Partial Public Class TuitionBillingViewModel
 
       ' This returns at once, before any fetch queued above has finished. The first reads after
       ' TuitionApplicant changes return Nothing or the previous applicant's record, and the
-      ' fetched record appears only on a later read.
+      ' fetched record appears once its arrival raises change notifications for the bindings.
       Return Me.m_TuitionApplicant_TuitionApplicantLK
     End Get
     Set(ByVal value As LKTuitionApplicantViewModel)
@@ -709,6 +716,15 @@ Partial Public Class TuitionBillingViewModel
 
     End Set
   End Property
+
+  ''' <summary>Stores a fetched applicant record and refreshes the properties derived from it</summary>
+  Private Sub ApplyTuitionApplicantLK(LK As LKTuitionApplicantViewModel)
+    Me.TuitionApplicant_TuitionApplicantLK = LK
+    ' The TuitionApplicant_ fields in every piece of this class read through the record, so an
+    ' empty name refreshes all of them. A failed fetch raises nothing, as before, so the
+    ' bindings do not re-read and queue the fetch again at once.
+    If LK IsNot Nothing Then RaisePropertyChanged("")
+  End Sub
 
 #Region "LK Ref Properties"
 
