@@ -41,6 +41,7 @@ Partial Public Class TuitionBillingViewModel
         ' The list is scanned only when the cached item is missing or its ID no longer matches
         ' ActivityRate. Otherwise the earlier match is returned without a search.
         If m_ActivityRate_ActivityRateLK Is Nothing OrElse m_ActivityRate_ActivityRateLK.ID <> ActivityRate Then
+          m_ActivityRate_ActivityRateLK = Nothing
           If ParentCollection IsNot Nothing Then
             For Each LKItem In ParentCollection.ActivityRateLK
               If LKItem.ID = ActivityRate Then
