@@ -45,6 +45,8 @@ Partial Public Class TuitionBillingViewModel
                     ' cache hit costs no scan.
                     If m_Bursary1_BursaryLK Is Nothing OrElse m_Bursary1_BursaryLK.ID <> Bursary1 Then
 
+                        m_Bursary1_BursaryLK = Nothing
+
                         ' Whenever the row belongs to a collection, the collection's list is used
                         ' and the row's own BursaryLK is ignored.
                         If ParentCollection IsNot Nothing Then
