@@ -622,9 +622,10 @@ Public Class TuitionBillingViewModelCollection
             ' This runs on the thread pool and is not awaited, so this method returns before the
             ' invoices are loaded. The Nothing check stops invoices that are already loaded from
             ' being fetched again when the same row is reselected.
+            Dim SelectedViewModel = CurrentListViewModel
             Task.Run(
                 Async Function()
-                    Await CurrentListViewModel.LoadDLInvoiceAsync
+                    Await SelectedViewModel.LoadDLInvoiceAsync
                 End Function
             )
         End If
