@@ -315,19 +315,20 @@ Public Class VisionAssignmentItemViewModelCollection
                     ' A failed fetch leaves an empty list rather than Nothing, so
                     ' AvailableVisionWorkflowItemLK can still filter it.
                     VisionWorkflowItemLK = New List(Of LKVisionWorkflowItemViewModel)
+                    LookupsLoaded = False
                 End If
 
                 RaisePropertyChanged("AvailableVisionWorkflowItemLK")
-                RaisePropertyChanged("VisionWorkflowItem_DisplayName")
+                RaisePropertyChanged("VisionWorkflowItemLK")
                 RaisePropertyChanged("VisionWorkflowItem_DisplayName")
 
             End If
 
         End If
 
-        ' This always returns True, even when the fetch failed or nothing was loaded in dependant
-        ' mode.
-        Return True
+        ' This returns False when the fetch failed, and True otherwise, including when nothing was
+        ' loaded in dependant mode.
+        Return LookupsLoaded
 
     End Function
 
