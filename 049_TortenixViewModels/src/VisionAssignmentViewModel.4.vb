@@ -511,7 +511,7 @@ Partial Public Class VisionAssignmentViewModel
 #If DEBUG Then
       If Bootstrapper.IsDesignMode Then Return False
 #End If
-      Return TeacherID_TeacherLK?.VisionModerator
+      Return If(TeacherID_TeacherLK?.VisionModerator, False)
     End Get
   End Property
 
@@ -552,7 +552,7 @@ Partial Public Class VisionAssignmentViewModel
 #If DEBUG Then
       If Bootstrapper.IsDesignMode Then Return False
 #End If
-      Return TeacherID_TeacherLK?.VisionAdministrator
+      Return If(TeacherID_TeacherLK?.VisionAdministrator, False)
     End Get
   End Property
 
