@@ -15,10 +15,10 @@ Partial Public Class VisionAssignmentViewModel
         Get
             ' Without a partner ID there is no entry, whatever the parent or the lists hold.
             If Me.Partner.HasValue Then
-                ' A teacher record card as parent takes priority over every lookup. The card's own
-                ' LKTeacherViewModel is returned whatever ID Partner holds, and the cache field is
+                ' A teacher record card as parent is checked before every lookup. The card's own
+                ' LKTeacherViewModel is returned when its ID equals Partner, and the cache field is
                 ' neither read nor written.
-                If ParentCollection IsNot Nothing AndAlso ParentCollection.ParentRecordCardViewModel IsNot Nothing AndAlso ParentCollection.ParentRecordCardViewModel.GetType Is GetType(TeacherViewModel) Then
+                If ParentCollection IsNot Nothing AndAlso ParentCollection.ParentRecordCardViewModel IsNot Nothing AndAlso ParentCollection.ParentRecordCardViewModel.GetType Is GetType(TeacherViewModel) AndAlso CType(ParentCollection.ParentRecordCardViewModel, TeacherViewModel).LKTeacherViewModel IsNot Nothing AndAlso CType(ParentCollection.ParentRecordCardViewModel, TeacherViewModel).LKTeacherViewModel.ID = Me.Partner Then
                     Return CType(ParentCollection.ParentRecordCardViewModel, TeacherViewModel).LKTeacherViewModel
                 ElseIf ParentCollection IsNot Nothing AndAlso ParentCollection.TeacherLK Is Nothing Then
                     Return Nothing
@@ -30,6 +30,7 @@ Partial Public Class VisionAssignmentViewModel
                     ' cache holds the entry for teacher A and Partner now holds B, the list is
                     ' searched for B.
                     If m_Partner_TeacherLK Is Nothing OrElse m_Partner_TeacherLK.ID <> Me.Partner Then
+                        m_Partner_TeacherLK = Nothing
                         If ParentCollection IsNot Nothing Then
                             ' The first entry with a matching ID wins, and any later duplicates
                             ' are never reached. The search is linear in the size of the list.
