@@ -323,10 +323,11 @@ Partial Public Class VisionAssignmentViewModel
                     ' The cached row is reused only while its ID still equals Moderator.
                     ' Changing Moderator forces a fresh scan on the next read.
                     If (m_Moderator_TeacherLK Is Nothing) OrElse (m_Moderator_TeacherLK.ID <> Moderator) Then
+                        m_Moderator_TeacherLK = Nothing
                         If ParentCollection IsNot Nothing Then
                             ' This is a linear scan, and the first row with a matching ID
                             ' wins. If the list holds duplicate IDs, the earliest one is used.
-                            ' When the cache was empty and no row matches, the getter returns
+                            ' When no row matches, the getter returns
                             ' Nothing.
                             For Each teacher As LKTeacherViewModel In ParentCollection.TeacherLK
                                 If teacher.ID = Moderator Then
