@@ -502,6 +502,7 @@ Public Class VisionObservationQuestionResponseViewModel
             ' or its ID no longer matches the current foreign key. The search is linear and the
             ' first entry with a matching ID wins.
             If m_VisionObservationCategoryResponse_VisionObservationCategoryResponseLK Is Nothing OrElse m_VisionObservationCategoryResponse_VisionObservationCategoryResponseLK.ID <> Me.VisionObservationCategoryResponse Then
+                m_VisionObservationCategoryResponse_VisionObservationCategoryResponseLK = Nothing
                 If Me.ParentCollection IsNot Nothing Then
                     For Each item In Me.ParentCollection.VisionObservationCategoryResponseLK
                         If item.ID = Me.VisionObservationCategoryResponse Then
@@ -685,6 +686,7 @@ Public Class VisionObservationQuestionResponseViewModel
             ' The found entry is cached. The list is searched again only when the cache is empty
             ' or its ID differs from VisionObservationQuestion. The first matching entry wins.
             If m_VisionObservationQuestion_VisionObservationQuestionLK Is Nothing OrElse m_VisionObservationQuestion_VisionObservationQuestionLK.ID <> Me.VisionObservationQuestion Then
+                m_VisionObservationQuestion_VisionObservationQuestionLK = Nothing
                 If Me.ParentCollection IsNot Nothing Then
                     For Each item In Me.ParentCollection.VisionObservationQuestionLK
                         If item.ID = Me.VisionObservationQuestion Then
