@@ -681,12 +681,16 @@ Public Class ZendevioAccessViewModel
                         Dim ZendevioContactProxy As New Zendevio.DataProxy.ZendevioContactProxy()
                         Dim GetZendevioContactByZendevioNameReplyContext As ServerModelListReplyContext(Of Zendevio.Models.ZendevioContactModel) = Await ZendevioContactProxy.GetZendevioContactByZendevioNameAsync(ZendevioContactModel.ZendevioName)
 
-                        ' The loop ends only when a lookup succeeds with no match. A failed
-                        ' lookup is treated like a taken name and moves to the next number.
+                        ' The loop ends when a lookup succeeds with no match. A failed
+                        ' lookup returns to ViewRecord with no proposal.
                         If GetZendevioContactByZendevioNameReplyContext.Success = True Then
                             If GetZendevioContactByZendevioNameReplyContext.ModelList.Count = 0 Then
                                 Exit Do
                             End If
+                        Else
+                            BaseViewModel.DisplayErrorMessage("Create Zendevio Account", "Cannot connect to Zendevio - Please Try Later " & GetZendevioContactByZendevioNameReplyContext.ErrorContext.Message)
+                            TortenixAccessDisplayMode = TortenixAccessDisplayModeEnum.ViewRecord
+                            Return New CommandReplyContext(True)
                         End If
 
                         NumberIncrement += 1
