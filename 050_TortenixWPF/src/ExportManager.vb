@@ -18,8 +18,10 @@ Public Class ExportManager
 
         Dim ExcelExporter As DataPresenterExcelExporter = New DataPresenterExcelExporter
         AddHandler ExcelExporter.ExportEnded, AddressOf DataPresenterExcelExporter_ExportEnded
+        AddHandler ExcelExporter.RecordExported, AddressOf DataPresenterExcelExporter_RecordExported
 
         Filename = IO.Path.GetTempFileName()
+        IO.File.Delete(Filename)
         Filename = IO.Path.GetDirectoryName(Filename) & "\" & IO.Path.GetFileNameWithoutExtension(Filename) & ".xlsx"
 
         Try
@@ -27,7 +29,7 @@ Public Class ExportManager
             ExcelExporter.Export(XamDataGrid, Filename, Infragistics.Documents.Excel.WorkbookFormat.Excel2007)
 
         Catch ex As Exception
-
+            System.Windows.MessageBox.Show(ex.Message)
         End Try
 
     End Sub
