@@ -179,7 +179,7 @@ Partial Public Class SpreadsheetImportViewModel
         End Get
         Set(ByVal value As Boolean)
             If ChangePropertyValue(m_Validating, value) Then
-                RaisePropertyChanged("Validating")
+                RaisePropertyChanged("Processing")
                 RaisePropertyChanged("IssuesFound_Formatted")
                 ' Parent must be assigned before any stage sets Processing, or this line
                 ' throws.
@@ -214,7 +214,7 @@ Partial Public Class SpreadsheetImportViewModel
         End Get
         Set(ByVal value As List(Of ValidationProgressMsg))
             If ChangePropertyValue(m_ValidationProgressMessages, value) Then
-                RaisePropertyChanged("ErrorMessages")
+                RaisePropertyChanged("ValidationProgressMessages")
             End If
         End Set
     End Property
@@ -402,19 +402,19 @@ Partial Public Class SpreadsheetImportViewModel
                 Select Case ColProperty.DateFormat
                     Case SpeadsheetColumnMap.DateFormatEnum.DD_MMM_YY
                         'This is recognised correctly
-                        Date.TryParse(row.Cells(ColProperty.ColNo).Value, RtnDate)
+                        If Not Date.TryParse(row.Cells(ColProperty.ColNo).Value, RtnDate) Then Return False
                     Case SpeadsheetColumnMap.DateFormatEnum.DD_MM_YY
                         ' Parts are taken as day/month/year, in the order DateSerial(year,
                         ' month, day) expects.
                         Dim DateP As String() = CStr(row.Cells(ColProperty.ColNo).Value).Split("/")
-                        Date.TryParse(DateSerial(DateP(2), DateP(1), DateP(0)), RtnDate)
+                        If Not Date.TryParse(DateSerial(DateP(2), DateP(1), DateP(0)), RtnDate) Then Return False
                     Case SpeadsheetColumnMap.DateFormatEnum.MM_DD_YY
                         ' Parts are taken as month/day/year.
                         Dim DateP As String() = CStr(row.Cells(ColProperty.ColNo).Value).Split("/")
-                        Date.TryParse(DateSerial(DateP(2), DateP(0), DateP(1)), RtnDate)
+                        If Not Date.TryParse(DateSerial(DateP(2), DateP(0), DateP(1)), RtnDate) Then Return False
                     Case Else
                         'This is iffy
-                        Date.TryParse(row.Cells(ColProperty.ColNo).Value, RtnDate)
+                        If Not Date.TryParse(row.Cells(ColProperty.ColNo).Value, RtnDate) Then Return False
                 End Select
                 DateValue = RtnDate
             End If
@@ -932,7 +932,7 @@ Partial Public Class SpreadsheetImportViewModel
                     End Select
 
                 Catch ex As Exception
-                    LogIssue(count, 0, $"Can't Read Row {Item.RowNo.ToString} {ex.Message}")
+                    LogIssue(count + 4, 0, $"Can't Read Row {Item.RowNo.ToString} {ex.Message}")
                 End Try
             Next
 
