@@ -105,7 +105,12 @@ Public Class UpdateManager
 
                         If Name = "Tortenix.Updater.exe" Then
                             InstallingNewUpdater = True
-                            GetNewUpdater(DistributionType)
+                            Try
+                                GetNewUpdater(DistributionType)
+                            Catch
+                                InstallingNewUpdater = False
+                                Throw
+                            End Try
 
                         Else
                             CheckForNewFiles = True
@@ -146,11 +151,13 @@ Public Class UpdateManager
         If DistributionType = DistributionTypeEnum.[Staging] Then Folder = "staging"
 
         ' Download the zip file which has the updater in it.
+        Dim client As WebClient = Nothing
         Try
 
-            Dim client = New WebClient()
+            client = New WebClient()
             AddHandler client.DownloadFileCompleted,
             Sub(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs)
+                client.Dispose()
                 If (e.Error IsNot Nothing) Then
                     MsgBox("Download Error for file - Tortenix.Updater.zip - " & e.Error.Message)
                     InstallingNewUpdater = False
@@ -163,6 +170,7 @@ Public Class UpdateManager
             client.DownloadFileAsync(Uri, $"{DistributionDir}/Tortenix.Updater.zip")
 
         Catch ex As Exception
+            client?.Dispose()
             InstallingNewUpdater = False
         End Try
 
