@@ -61,7 +61,7 @@ Public Class InsightWindowLoader
 			If ReportViewModel.Design.PageOrientation = Core.ViewModels.TortenixCoreEnums.PageOrientationEnum.Landscape Then
 				PrintTicketOrientation = PageOrientation.Landscape
 				' Landscape swaps width and height. For example, 794 by 1123 becomes 1123 by 794.
-				PageMediaSize = New PageMediaSize(PageMediaSizeName.ISOA4Rotated, PageSize.PageHeight, PageSize.PageWidth)
+				PageMediaSize = New PageMediaSize(PageSize.PageHeight, PageSize.PageWidth)
 			End If
 
 			PrintTicket = New PrintTicket With {
@@ -100,7 +100,8 @@ Public Class InsightWindowLoader
 
 			' The page size comes from the ticket's media size, so landscape uses the swapped
 			' dimensions.
-			Dim Paginator = New InsightPaginator(InsightViewModel, SectionIDX, New Size(PrintTicket.PageMediaSize.Width, PrintTicket.PageMediaSize.Height), dlg.PageRangeSelection, dlg.PageRange)
+			Dim MediaTicket As PrintTicket = If(PrintTicket, dlg.PrintTicket)
+			Dim Paginator = New InsightPaginator(InsightViewModel, SectionIDX, New Size(MediaTicket.PageMediaSize.Width, MediaTicket.PageMediaSize.Height), dlg.PageRangeSelection, dlg.PageRange)
 
 			dlg.PrintDocument(Paginator, InsightViewModel.CurrentDocument.DocumentName)
 			' Clears the progress text once PrintDocument returns.
