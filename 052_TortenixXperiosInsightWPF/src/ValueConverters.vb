@@ -160,7 +160,7 @@ Public Class RenderTextAlignmentConverter
 					Return TextAlignment.Justify
 
 				Case Else
-					Return HorizontalAlignment.Left
+					Return TextAlignment.Left
 
 			End Select
 
