@@ -24,7 +24,7 @@ Public Class ConnectionManager
                 ' A failed reply goes back unchanged and leaves the view model untouched.
                 Return Reply
             Else
-                MaintDateTime = Reply.ReplyObject.Value
+                MaintDateTime = Reply.ReplyObject.GetValueOrDefault()
             End If
         End Using
 
