@@ -67,7 +67,7 @@ Partial Public MustInherit Class DatabaseManagerViewModel
             For i As Integer = 1 To 15
                 ' ForceResync or a cancellation request cuts the wait short so the next pass
                 ' starts immediately. A missing token source counts as not cancelled.
-                If LocalDatabase.ForceResync OrElse LocalDatabase.CancellationTokenSource?.IsCancellationRequested Then Exit For
+                If Not LocalDatabase.SyncInProgress AndAlso (LocalDatabase.ForceResync OrElse LocalDatabase.CancellationTokenSource?.IsCancellationRequested) Then Exit For
                 Await Task.Delay(1000)
             Next
 
