@@ -91,7 +91,7 @@ Partial Public MustInherit Class DatabaseManagerViewModel
                         ' stopwatch.
                         LocalDatabase.SyncInProgress = False
                         XperiosViewModel.ConsoleViewModel.CurrentProcess = XperiosLanguage.GetLanguageString("Uptodate_Label", "All data is NOT up to date")
-                        Return New ServerReplyContext
+                        Return ConnReplyContext.ToServerReplyContext
                     End If
 
                     Dim Reply As ServerObjectReplyContext(Of DateTime)
@@ -102,7 +102,8 @@ Partial Public MustInherit Class DatabaseManagerViewModel
                     If ConnReplyContext.ReplyObject = True Then
                         Reply = LocalDatabase.GetLastSyncDateTime
                         If Reply.Success = False Then
-                            Return Reply.ToServerReplyContext
+                            ReplyContext = Reply.ToServerReplyContext
+                            Exit Try
                         End If
                         LastSyncDateTime = Reply.ReplyObject
                         CacheReplyContext = Await DBProxy.GetCacheChangedListAsync(LastSyncDateTime, Not (XperiosViewModel.CurrentCustomer.CustomerNo = 100001))
@@ -191,7 +192,7 @@ Partial Public MustInherit Class DatabaseManagerViewModel
                                     ReplyContext = SharedTableValidateReply.ToServerReplyContext
                                     Exit Try
                                 End If
-                                ExistingItem = CacheList.CacheList.Where(Function(x) x.TableName = CacheItem.TableName).FirstOrDefault
+                                ExistingItem = CacheList.CacheList.Where(Function(x) x.TableName = CacheItem.TableName AndAlso x.UseMasterDatabase = True).FirstOrDefault
                                 If ExistingItem IsNot Nothing Then
                                     ExistingItem.LastSync = CDate("01-Jan-2000")
                                 Else
@@ -296,8 +297,11 @@ Partial Public MustInherit Class DatabaseManagerViewModel
                         Dim DeleteReplyContext = Await SyncDatabaseDeleteAsync(Item.TableName, Item.RecordID, Item.UseMasterDatabase)
                         If DeleteReplyContext.Success = False Then
                             Await XperiosViewModel.LogErrorAsync(DeleteReplyContext.ErrorContext)
-                            ' The error is logged and the remaining deletes are skipped.
-                            ' ReplyContext is left as it is.
+                            ' A table that is not held locally holds no row to delete. Otherwise
+                            ' the error is logged, the remaining deletes are skipped and
+                            ' ReplyContext is marked as failed.
+                            If DeleteReplyContext.ErrorContext.Message.Contains("no such table") Then Continue For
+                            ReplyContext.SetError("Sync - Delete Section", New Exception(DeleteReplyContext.ErrorContext.Message), "PerformSyncAsync", "")
                             Exit For
                         End If
                     Catch ex As Exception
