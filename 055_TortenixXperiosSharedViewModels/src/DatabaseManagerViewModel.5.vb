@@ -77,6 +77,14 @@ Partial Public MustInherit Class DatabaseManagerViewModel
 
                                     lSR = Await XperiosViewModel.ConsoleViewModel.ProcessUpdatedSyncRecordsAsync(lSyncBean.SyncTable.TableName, lSyncBean.SyncTable.UseMasterDatabase, lSyncBean.ModelList)
 
+                                    If lSR.Success = False Then
+
+                                        XperiosViewModel.ConsoleViewModel.AddNotification(TortenixCoreEnums.NotificationTypeEnum.Error, lSyncBean.SyncTable.TableName & " - Sync DB update failed", "", Nothing)
+
+                                        Await XperiosViewModel.LogErrorAsync(lSR.ErrorContext)
+
+                                    End If
+
                                 End If
 
                             End If
@@ -145,6 +153,8 @@ Partial Public MustInherit Class DatabaseManagerViewModel
             Loop Until SyncCancellationTokenSource.Token.IsCancellationRequested OrElse SyncUpdateQueue.IsCompleted
 
         Catch ex As InvalidOperationException
+
+        Catch ex As OperationCanceledException
 
         Catch ex As Exception
 
@@ -218,7 +228,7 @@ Partial Public MustInherit Class DatabaseManagerViewModel
             Dim lEndTime As DateTime = DateTime.Now.AddSeconds(30)
 
             ' Waits 30 seconds in 5-second slices, so an abort is seen within about 5 seconds.
-            ' Thread.Sleep blocks the calling thread instead of yielding.
+            ' Task.Delay yields the calling thread instead of blocking it.
             While DateTime.Now < lEndTime
 
                 ' Exit Do leaves the outer loop, not just this wait.
@@ -226,7 +236,7 @@ Partial Public MustInherit Class DatabaseManagerViewModel
 
                 Try
 
-                    System.Threading.Thread.Sleep(5000)
+                    Await Task.Delay(5000)
 
                 Catch ex As System.Threading.ThreadInterruptedException
 
