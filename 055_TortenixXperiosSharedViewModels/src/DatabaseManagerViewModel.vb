@@ -238,11 +238,11 @@ Partial Public MustInherit Class DatabaseManagerViewModel
     ''' </summary>
     Public Property LocalDirect As Boolean
         Set
-            RaisePropertyChanged("LocalDirect")
             ' Unlike Staging and Production, this leaves ProxyHelper.APIConnectorInstance as
             ' it was, so API calls keep going to whichever server Staging or Production chose
             ' last.
             ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.LocalDirect
+            RaisePropertyChanged("LocalDirect")
             RaisePropertyChanged("Production")
             RaisePropertyChanged("Staging")
         End Set
@@ -253,12 +253,12 @@ Partial Public MustInherit Class DatabaseManagerViewModel
 
     Public Property Staging As Boolean
         Set
-            RaisePropertyChanged("Staging")
             ' The data manager and the API connector are both pointed at staging. Keep the two
             ' assignments together; setting only one would send data and API calls to
             ' different servers.
             ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.Staging
             ProxyHelper.APIConnectorInstance = DataMgrInstanceEnum.Staging
+            RaisePropertyChanged("Staging")
             RaisePropertyChanged("Production")
             RaisePropertyChanged("LocalDirect")
         End Set
@@ -270,11 +270,11 @@ Partial Public MustInherit Class DatabaseManagerViewModel
 
     Public Property Production As Boolean
         Set
-            RaisePropertyChanged("Production")
             ' As with Staging, both targets move together to the live server so data and API
             ' calls stay on the same server.
             ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.LiveServer
             ProxyHelper.APIConnectorInstance = DataMgrInstanceEnum.LiveServer
+            RaisePropertyChanged("Production")
             RaisePropertyChanged("Staging")
             RaisePropertyChanged("LocalDirect")
         End Set
@@ -793,6 +793,7 @@ Partial Public MustInherit Class DatabaseManagerViewModel
         Get
             ' Native names are used, so each language is listed in its own script whatever the
             ' current UI language is.
+            m_LanguageList.Clear()
             For Each oLang As Language In XperiosViewModel.ZendevioContactViewModelCollection.SupportedLanguageList
                 m_LanguageList.Add(oLang.LanguageNativeName)
             Next
