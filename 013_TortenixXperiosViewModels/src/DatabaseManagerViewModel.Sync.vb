@@ -34,7 +34,8 @@ Partial Public MustInherit Class DatabaseManagerViewModel
         End Select
 
         ' The missing-proxy, missing-method and completed paths all return this reply as
-        ' created; only a failed read returns the server's reply.
+        ' created; a read with no reply returns it with the error set, and any other failed
+        ' read returns the server's reply.
         Dim rvalue As New ServerReplyContext
 
         Dim SyncClass = ProxyHelper.GetProxyInstance(CacheListItem.TableName)
@@ -79,7 +80,15 @@ Partial Public MustInherit Class DatabaseManagerViewModel
             ' This call already retries, so a failure here has failed every attempt.
             Result = Await ProcessSyncTakesAsync(CacheListItem, offset, Take, SyncClass, GetMethod)
 
-            ' The thread count is decreased only on this failure path within this method.
+            ' The thread count is decreased only on these failure paths within this method.
+            If Result Is Nothing Then
+                XperiosViewModel.ConsoleViewModel.AddNotification(TortenixCoreEnums.NotificationTypeEnum.Bad, $"{CacheListItem.TableName} - No reply from the server", "", Nothing)
+                Await XperiosViewModel.LogErrorAsync($"{CacheListItem.TableName} - No reply from the server", "Sync", "")
+                DecreaseThreadCnt()
+                rvalue.SetError($"Syncing local table {CacheListItem.TableName}", "No reply from the server", "")
+                Return rvalue
+            End If
+
             If Result.Success = False Then
                 'We log the error here
                 XperiosViewModel.ConsoleViewModel.AddNotification(TortenixCoreEnums.NotificationTypeEnum.Bad, CacheListItem.TableName & " - " & Result.ErrorContext.Message, "", Nothing)
@@ -145,6 +154,7 @@ Partial Public MustInherit Class DatabaseManagerViewModel
 
         Do
             ' A call that throws counts as a failed attempt, just like an unsuccessful reply.
+            Dim attemptError As Exception = Nothing
             Try
 
                 ' CustomerID is sent only for a shared table that uses the master database;
@@ -162,8 +172,12 @@ Partial Public MustInherit Class DatabaseManagerViewModel
                 End If
 
             Catch ex As Exception
-
+                attemptError = ex
             End Try
+
+            If attemptError IsNot Nothing Then
+                Await XperiosViewModel.LogErrorAsync($"{CacheListItem.TableName} - {attemptError.Message}", "Sync", "")
+            End If
 
             If Result IsNot Nothing AndAlso Result.Success Then
                 Exit Do
