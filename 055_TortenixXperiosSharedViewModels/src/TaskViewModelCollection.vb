@@ -21,6 +21,11 @@ Public MustInherit Class TaskViewModelCollection
 	''' </summary>
 	Private DoGetList As Boolean = False
 
+	''' <summary>
+	''' Counts polling loop starts; a loop ends once a newer loop has been started.
+	''' </summary>
+	Private GetListGeneration As Integer = 0
+
 #End Region
 
 #Region "Protected Data Members"
@@ -224,6 +229,7 @@ Public MustInherit Class TaskViewModelCollection
 		' starts, so the loop's first check sees True.
 		If Not DoGetList Then
 			DoGetList = True
+			GetListGeneration += 1
 			StartTaskGetListAsync().Forget()
 		End If
 
@@ -372,31 +378,38 @@ Public MustInherit Class TaskViewModelCollection
 		'potentially saturate the thread pool.
 
 		Dim SR As ServerReplyContext
+		Dim Generation As Integer = Me.GetListGeneration
 
 		'9Sep12 Moved from FormShow
 		SR = Await Me.InitialiseTaskCollectionAsync()
 
 		'An error has occurred
 		If Not SR.Success Then
-			' DoGetList stays True on this path, so a later StartTaskGetList call does nothing
-			' until StopTaskGetList clears the flag.
+			' DoGetList is cleared on this path, so a later StartTaskGetList call starts again.
 			Await XperiosViewModel.LogErrorAsync(SR.ErrorContext)
+			If Generation = Me.GetListGeneration Then Me.DoGetList = False
 			Exit Function
 		End If
 
 		' The first fetch runs at once. Later fetches start 30 seconds after the previous one
 		' finished, so the period is 30 seconds plus the fetch time.
-		Do While Me.DoGetList
-			Await Me.GetListAsync()
+		Do While Me.DoGetList AndAlso Generation = Me.GetListGeneration
+			Try
+				Await Me.GetListAsync()
+			Catch
+				If Generation = Me.GetListGeneration Then Me.DoGetList = False
+				Throw
+			End Try
 
 			' 30000 ms is 30 seconds. The delay cannot be cancelled, so a stop request waits it
 			' out.
 			Await Task.Delay(30000)  'Milliseconds
 		Loop
 
-		' Runs only after the loop ends, whether through StopTaskGetList or a failed fetch, and
-		' not when initialisation fails. The returned ServerReplyContext is ignored.
-		Me.ClearTaskCollection()
+		' Runs only after the loop ends, whether through StopTaskGetList or a failed fetch, unless
+		' a newer loop has started, and not when initialisation fails. The returned
+		' ServerReplyContext is ignored.
+		If Generation = Me.GetListGeneration Then Me.ClearTaskCollection()
 
 	End Function
 
