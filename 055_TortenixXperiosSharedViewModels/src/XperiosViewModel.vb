@@ -238,15 +238,15 @@ Public Class XperiosViewModel
     End Property
 
     ''' <summary>
-    ''' This is the last day of the start month, one year after AcademicYearStart. With start
-    ''' month 9 and start 1 September Y, it gives 30 September Y+1.
+    ''' This is the day before the start month begins, one year after AcademicYearStart. With start
+    ''' month 9 and start 1 September Y, it gives 31 August Y+1.
     ''' </summary>
     Public Shared ReadOnly Property AcademicYearEnd As Date
         Get
             If Date.Now.Month < CurrentConfiguration.StartAcademicYearMonth Then
-                Return New Date(Date.Now.Year, CurrentConfiguration.StartAcademicYearMonth, 1).AddMonths(1).AddDays(-1)
+                Return New Date(Date.Now.Year, CurrentConfiguration.StartAcademicYearMonth, 1).AddDays(-1)
             Else
-                Return New Date(Date.Now.Year + 1, CurrentConfiguration.StartAcademicYearMonth, 1).AddMonths(1).AddDays(-1)
+                Return New Date(Date.Now.Year + 1, CurrentConfiguration.StartAcademicYearMonth, 1).AddDays(-1)
             End If
         End Get
     End Property
