@@ -196,7 +196,7 @@ Public Class MainWindowViewModel
                 WebClientForFile.Proxy = WebProxyForFile
             End If
             AddHandler WebClientForFile.DownloadProgressChanged, Sub(sender As Object, e As System.Net.DownloadProgressChangedEventArgs)
-                                                                     UpdatedFileList(FileID).BytesProcessed = e.ProgressPercentage
+                                                                     UpdatedFileList(FileID).BytesProcessed = UpdatedFileList(FileID).Size * e.ProgressPercentage / 100
                                                                  End Sub
             AddHandler WebClientForFile.DownloadFileCompleted, Sub(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs)
                                                                    If Not e.Error Is Nothing Then
@@ -277,6 +277,8 @@ Public Class MainWindowViewModel
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Process Downloaded Files")
             RaiseEvent UpdateComplete(Me, New EventArgs)
+            LogFileWriter.Close()
+            Exit Sub
         End Try
 
         Dim DirInfo As System.IO.DirectoryInfo
@@ -313,6 +315,8 @@ Public Class MainWindowViewModel
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Create Archive")
             RaiseEvent UpdateComplete(Me, New EventArgs)
+            LogFileWriter.Close()
+            Exit Sub
         End Try
 
         Dim Components = From Component In Doc.Descendants("Component") Select Component
@@ -480,7 +484,8 @@ Public Class MainWindowViewModel
                         ExeFileInfo.CopyTo(ExecutingFolder & "\" & ExeFileInfo.Name, True)
                         LogFileWriter.WriteLine(Now.ToString & " - " & ExeFileInfo.FullName & " moved to " & ExecutingFolder & "\" & ExeFileInfo.Name)
                     Catch ex As Exception
-
+                        LogFileWriter.WriteLine(Now.ToString & " - " & ExeFileInfo.Name & " update error - " & ex.Message)
+                        MessageBox.Show(ex.Message & " - " & ExecutingFolder & "\" & ExeFileInfo.Name, "Update Installation copy " & System.Reflection.Assembly.GetExecutingAssembly().FullName)
                     End Try
                 End If
             Next
@@ -764,7 +769,7 @@ Public Class MainWindowViewModel
             LogFileWriter = New StreamWriter(LogFileName)
             LogFileWriter.WriteLine(Now.ToString & " - " & "Starting (.Net Updater)")
         Catch ex As Exception
-
+            If LogFileWriter Is Nothing Then LogFileWriter = StreamWriter.Null
         End Try
 
         Dim ExecutingFolder As String = GetExecutingFolder()
@@ -815,6 +820,7 @@ Public Class MainWindowViewModel
                 End If
                 MsgBox("Download Error for file - " & "Manifest.xml" & vbNewLine & Msg)
                 RaiseEvent UpdateComplete(Me, New EventArgs)
+                LogFileWriter.Close()
                 Exit Function
             End If
             Dim XMLText As String
@@ -823,6 +829,7 @@ Public Class MainWindowViewModel
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Check For Updates")
             RaiseEvent UpdateComplete(Me, New EventArgs)
+            LogFileWriter.Close()
             Exit Function
         End Try
 
@@ -858,7 +865,7 @@ Public Class MainWindowViewModel
 
             Dim NoOfDownloadsRequired As Int32 = 0
 
-            For Each ComponentElement In Components.Where(Function(x) CStr(x.Element("Name")) <> "Tortenix.exe")
+            For Each ComponentElement In Components.OrderBy(Function(x) CStr(x.Element("Name")) <> "Tortenix.exe")
 
                 Dim FileName As String = ComponentElement.Element("Name")
                 Dim UpdatedFileMajorVersion As Int32 = ComponentElement.Element("MajorVersion")
@@ -918,6 +925,9 @@ Public Class MainWindowViewModel
                     LogFileWriter.WriteLine(Now.ToString & " - " & String.Format("{0} {1}.{2}.{3}.{4} Current Version does not exist", FileName, UpdatedFileMajorVersion, UpdatedFileMinorVersion, UpdatedFileBuild, UpdatedFileRevision))
                 End If
 
+                ' Tortenix.exe comes first only to give its version to tortenix.exe.config; it is not downloaded.
+                If FileName = "Tortenix.exe" Then Continue For
+
                 If UpdatedFileMajorVersion = 0 Or
                     UpdatedFileMajorVersion > LocPara1 Or
                     (UpdatedFileMajorVersion = LocPara1 And UpdatedFileMinorVersion > LocPara2) Or
@@ -944,7 +954,7 @@ Public Class MainWindowViewModel
 
                     Dim NewGuid As Guid = Guid.NewGuid()
                     Dim UpdatedFileItem As New UpdatedFile(FilePath, FileName)
-                    UpdatedFileItem.Size = Size * 2
+                    UpdatedFileItem.Size = Size
                     UpdatedFileItem.BytesProcessed = 0
                     UpdatedFileList.Add(NewGuid, UpdatedFileItem)
                     LogFileWriter.WriteLine(Now.ToString & " - " & "Added " & SourceFileName.FullName & " to required download")
@@ -975,11 +985,13 @@ Public Class MainWindowViewModel
             If NoOfDownloads = 0 Then
                 ProcessCompleted = True
                 RaiseEvent UpdateComplete(Me, New EventArgs)
+                LogFileWriter.Close()
             End If
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Check For Updates")
             RaiseEvent UpdateComplete(Me, New EventArgs)
+            If NoOfDownloads = 0 Then LogFileWriter.Close()
             Exit Try
         End Try
     End Function
