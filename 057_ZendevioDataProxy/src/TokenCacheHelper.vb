@@ -52,6 +52,7 @@ Public NotInheritable Class TokenCacheHelper
             ' nested locks in ReadFromCache and WriteToCache do not block.
             SyncLock FileLock
                 Dim rawCached = DecryptCachedBytes(ReadFromCache())
+                If rawCached Is Nothing Then Exit Sub
                 Dim cachetext As String = System.Text.Encoding.UTF8.GetString(rawCached)
                 If cachetext.Contains(DreadedB2CUserNameMissing) Then
                     Dim adjustedText As String = cachetext.Replace(DreadedB2CUserNameMissing, userName)
