@@ -21,9 +21,10 @@ Public Class ZendevioAuditProxy
     ''' </summary>
     Private Shared Async Function GetExternalIPAsync() As Task(Of String)
         Try
-            Dim Client As New Net.Http.HttpClient()
-            Dim Result As String = Await Client.GetStringAsync("https://icanhazip.com/")
-            Return Result.TrimEnd
+            Using Client As New Net.Http.HttpClient()
+                Dim Result As String = Await Client.GetStringAsync("https://icanhazip.com/")
+                Return Result.TrimEnd
+            End Using
         Catch ex As Exception
             Return ""
         End Try
