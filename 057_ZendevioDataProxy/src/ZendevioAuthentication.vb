@@ -120,8 +120,8 @@ Public Class ZendevioAuthentication
             ' Reached when silent sign-in gave nothing, or when the access token is blank and
             ' ZendevioContactRead is 0; a blank token with any other read value is returned as is.
             Try
-                ' Interactive sign-in always asks for AppScopes, not the Scopes passed in.
-                authResult = Await clientApp.AcquireTokenInteractive(AppScopes) _
+                ' Interactive sign-in asks for the same Scopes passed in.
+                authResult = Await clientApp.AcquireTokenInteractive(Scopes) _
                     .WithAccount(account) _
                     .WithParentActivityOrWindow(ParentActivityOrWindow) _
                     .ExecuteAsync()
