@@ -159,10 +159,10 @@ Public Class MessageViewModel
                         Case Else
                             If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Create Then
                                 ' VB string comparison treats Nothing as equal to "", so a new
-                                ' message with no text hides this field whether the text is
+                                ' message with no text shows this field whether the text is
                                 ' Nothing or empty.
                                 If MessageText = "" Then
-                                    Return False
+                                    Return True
                                 Else
                                     Return True
                                 End If
