@@ -119,6 +119,7 @@ Public Class RoomMemberViewModelCollection
             If mUpdateItemList.Count > 0 Then
                 Dim mReply = Await _DataProxy.UpdateRoomMemberListAsync(mUpdateItemList).ConfigureAwait(False)
                 result = mReply
+                If Not result.Success Then Return result
 
                 For Each Entity In (From x In vmList
                                     Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted())
