@@ -216,6 +216,7 @@ Public Class RoomViewModelCollection
 
             If RoomModelList.Count > 0 Then
                 ServerReply = Await Proxy.UpdateRoomListAsync(RoomModelList)
+                If ServerReply IsNot Nothing AndAlso ServerReply.Success = False Then Return ServerReply
             End If
 
         End Using
