@@ -84,7 +84,9 @@ Public Class ZendevioAuditViewModelCollection
         Dim ServerReply As ServerModelReplyContext(Of ZendevioAuditModel)
 
         'Load the Item Model
-        ServerReply = Await New ZendevioAuditProxy(UseMaster).GetZendevioAuditAsync(ID)
+        Using ZendevioAuditProxy As New ZendevioAuditProxy(UseMaster)
+            ServerReply = Await ZendevioAuditProxy.GetZendevioAuditAsync(ID)
+        End Using
 
         ' On failure, or with no model returned, the current list is left as it is and the reply
         ' is still returned.
@@ -142,7 +144,10 @@ Public Class ZendevioAuditViewModelCollection
     Public Async Function GetItemsByZendevioIDAsync(ZendevioID As Guid) As Task(Of ServerModelListReplyContext(Of ZendevioAuditModel))
 
         'Load the Item Model
-        Dim ServerReply = Await New ZendevioAuditProxy(UseMaster).GetZendevioAuditByZendevioIDAsync(ZendevioID)
+        Dim ServerReply As ServerModelListReplyContext(Of ZendevioAuditModel)
+        Using ZendevioAuditProxy As New ZendevioAuditProxy(UseMaster)
+            ServerReply = Await ZendevioAuditProxy.GetZendevioAuditByZendevioIDAsync(ZendevioID)
+        End Using
         Await LoadListAsync(ServerReply)
 
         ' Lookups load even when the server reply failed.
@@ -238,13 +243,15 @@ Public Class ZendevioAuditViewModelCollection
         Dim ReplyObj As New ServerReplyContext
 
         'Send to Server to Update Model in Database
-        Dim AuditProxy As New ZendevioAuditProxy(UseMaster)
 
         Dim ZendevioAuditList = (From GroupItem In Me.VmList Where GroupItem.ItemModelBase IsNot Nothing AndAlso GroupItem.ItemModelBase.IsUpdateRequired(ObjectStateAction) Select GroupItem.ItemModel).ToList
         ' With nothing pending there is no server call and progress is not advanced, but the
         ' after-process and accept steps still run.
         If ZendevioAuditList.Count > 0 Then
-            ReplyObj = Await AuditProxy.UpdateZendevioAuditListAsync(ZendevioAuditList)
+            Using AuditProxy As New ZendevioAuditProxy(UseMaster)
+                ReplyObj = Await AuditProxy.UpdateZendevioAuditListAsync(ZendevioAuditList)
+            End Using
+            If ReplyObj.Success = False Then Return ReplyObj
 
             '*
             '* Increment the Update Stages Count so we know what stage we are saving
