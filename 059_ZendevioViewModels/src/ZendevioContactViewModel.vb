@@ -25,6 +25,7 @@ Public Class ZendevioContactViewModel
     Private m_ZendevioRole_Translator As Boolean
     Private m_Thumbnail As Byte()
     Private m_NewSignInEmail As String
+    Private m_DirectoryUserModel As ZendevioContactModel
 
 #Region "Combo Enums"
 
@@ -1267,6 +1268,17 @@ Public Class ZendevioContactViewModel
 
         Select Case ItemModel.ObjectState
             Case ObjectStateEnum.Added
+                ' When an earlier save of this model already created the directory user but
+                ' stopped before the row was written, that user is updated rather than created
+                ' again, and the photo is sent as for a modified contact.
+                If m_DirectoryUserModel Is ItemModel Then
+                    Reply = Await ParentCollection.ZendevioADProxy.UpdateUserAsync(ItemModel)
+                    If Reply.Success AndAlso Thumbnail IsNot Nothing AndAlso NewThumbnail Then
+                        Reply = Await ParentCollection.ZendevioADProxy.UpdateUserThumbnailAsync(ZendevioID, Thumbnail)
+                        If Reply.Success Then NewThumbnail = False
+                    End If
+                    Return Reply
+                End If
                 ' A new contact has no directory user yet, so one is created from the whole model.
                 ' The reply carries the ID the directory assigned.
                 Dim CreateReply = Await ParentCollection.ZendevioADProxy.CreateUserAsync(ItemModel)
@@ -1276,6 +1288,7 @@ Public Class ZendevioContactViewModel
                     ' This goes through the ZendevioID setter, so it also marks the item and
                     ' collection modified.
                     ZendevioID = CreateReply.Model.ZendevioID
+                    m_DirectoryUserModel = ItemModel
                     ' The photo can only be uploaded once the user exists and has an ID, so this
                     ' comes after the create. It runs only when a picture is held and was changed
                     ' since the last upload.
