@@ -607,7 +607,7 @@ Public Class ZendevioContactViewModelCollection
    Public ReadOnly Property WarningTest_Label As String
       Get
          Dim DefaultString As String = "Warning - You are currently working with a Test Database"
-         Return ZendevioLanguage.GetLanguageString("WarningTest_ToolTip", DefaultString)
+         Return ZendevioLanguage.GetLanguageString("WarningTest_Label", DefaultString)
       End Get
    End Property
 
@@ -937,11 +937,8 @@ Public Class ZendevioContactViewModelCollection
                AddAsync.Forget
             ElseIf DisplayMode = DisplayModeEnum.EditRecord Then
                UpdateContactAsync.Forget
-               ' UpdateContactAsync is not awaited, so these two lines run at once. The screen is
-               ' back in ViewRecord with Modified cleared while validation and the save are still
-               ' running.
-               Modified = False
-               DisplayMode = DisplayModeEnum.ViewRecord
+               ' UpdateContactAsync is not awaited. It puts the screen back in ViewRecord with
+               ' Modified cleared once validation and the save have succeeded.
             ElseIf DisplayMode = DisplayModeEnum.ResetPassword Then
                UpdatePasswordAsync.Forget
                Modified = False
@@ -990,18 +987,19 @@ Public Class ZendevioContactViewModelCollection
    ''' Thumbnail unchanged and shows no error.
    ''' </summary>
    Private Async Function GetThumbnailAsync() As Task
-      If CurrentListViewModel IsNot Nothing Then
-         CurrentListViewModel.NewThumbnail = False
+      Dim SelectedViewModel As ZendevioContactViewModel = CurrentListViewModel
+      If SelectedViewModel IsNot Nothing Then
+         SelectedViewModel.NewThumbnail = False
          If ZendevioADProxy IsNot Nothing Then
-            Dim ReplyContext As ServerObjectReplyContext(Of Byte()) = Await Task.Run(Async Function() Await ZendevioADProxy.GetUserThumbnailAsync(CurrentListViewModel.ZendevioID))
+            Dim ReplyContext As ServerObjectReplyContext(Of Byte()) = Await Task.Run(Async Function() Await ZendevioADProxy.GetUserThumbnailAsync(SelectedViewModel.ZendevioID))
             If ReplyContext.Success = True Then
                If ReplyContext.ReplyObject Is Nothing Then
-                  CurrentListViewModel.Thumbnail = Nothing
+                  SelectedViewModel.Thumbnail = Nothing
                Else
-                  CurrentListViewModel.Thumbnail = ReplyContext.ReplyObject
+                  SelectedViewModel.Thumbnail = ReplyContext.ReplyObject
                End If
                ' Clears Modified so loading the picture is not treated as an edit of the record.
-               CurrentListViewModel.Modified = False
+               SelectedViewModel.Modified = False
             End If
          End If
       End If
@@ -1060,6 +1058,8 @@ Public Class ZendevioContactViewModelCollection
       If Await ValidateUserAsync() Then
          Dim ReplyContext As ServerReplyContext = Await CurrentListViewModel.SaveDataAsync
          If ReplyContext.Success Then
+            Modified = False
+            DisplayMode = DisplayModeEnum.ViewRecord
             If ZendevioContactChangedAction IsNot Nothing Then
                ZendevioContactChangedAction.Invoke
             End If
@@ -1434,7 +1434,6 @@ Public Class ZendevioContactViewModelCollection
 
    Public Async Function UpdateListAsync(Optional ObjectStateAction As ObjectStateActionEnum = ObjectStateActionEnum.All) As Task(Of ServerReplyContext)
       Dim replyContext As New ServerReplyContext
-      Dim contactproxy As New ZendevioContactProxy(UseMaster)
       Dim itemlist As List(Of ZendevioContactModel) = (From obj As ZendevioContactViewModel In VmList Where obj.ItemModelBase IsNot Nothing AndAlso obj.ItemModelBase.IsUpdateRequired(ObjectStateAction) Select obj.ItemModel).ToList()
 
 
@@ -1442,7 +1441,9 @@ Public Class ZendevioContactViewModelCollection
       ' instance.
       If itemlist.Count > 0 Then
 
-         replyContext = Await contactproxy.UpdateZendevioContactListAsync(itemlist)
+         Using contactproxy As New ZendevioContactProxy(UseMaster)
+            replyContext = Await contactproxy.UpdateZendevioContactListAsync(itemlist)
+         End Using
 
       End If
 
