@@ -62,7 +62,10 @@ Public Class ZendevioDirectoryCommentViewModelCollection
 #Region "Get Item"
     Public Async Function GetItemAsync(ID As Guid) As Task(Of ServerReplyContext)
 
-        Dim ServerReply As ServerModelReplyContext(Of ZendevioDirectoryCommentModel) = Await New ZendevioDirectoryCommentProxy(UseMaster).GetZendevioDirectoryCommentAsync(ID)
+        Dim ServerReply As ServerModelReplyContext(Of ZendevioDirectoryCommentModel)
+        Using dataProxy As New ZendevioDirectoryCommentProxy(UseMaster)
+            ServerReply = Await dataProxy.GetZendevioDirectoryCommentAsync(ID)
+        End Using
 
         If ServerReply.Success AndAlso ServerReply.Model IsNot Nothing Then
             ' Cleared only after a successful reply with a model, so a failed fetch keeps the
@@ -100,7 +103,10 @@ Public Class ZendevioDirectoryCommentViewModelCollection
 #Region "Get Items By Associated ZendevioDirectoryEntry"
     Public Async Function GetItemsByZendevioDirectoryEntryAsync(ZendevioDirectoryEntry As Guid) As Task(Of ServerModelListReplyContext(Of ZendevioDirectoryCommentModel))
 
-        Dim ServerReply As ServerModelListReplyContext(Of ZendevioDirectoryCommentModel) = Await New ZendevioDirectoryCommentProxy(UseMaster).GetZendevioDirectoryCommentByZendevioDirectoryEntryAsync(ZendevioDirectoryEntry)
+        Dim ServerReply As ServerModelListReplyContext(Of ZendevioDirectoryCommentModel)
+        Using dataProxy As New ZendevioDirectoryCommentProxy(UseMaster)
+            ServerReply = Await dataProxy.GetZendevioDirectoryCommentByZendevioDirectoryEntryAsync(ZendevioDirectoryEntry)
+        End Using
 
         Await LoadListAsync(ServerReply)
 
@@ -165,7 +171,7 @@ Public Class ZendevioDirectoryCommentViewModelCollection
         'Update database here
         If True Then
             ReplyContext = New ServerReplyContext
-            Dim dataProxy As New ZendevioDirectoryCommentProxy(Me.UseMaster)
+            Using dataProxy As New ZendevioDirectoryCommentProxy(Me.UseMaster)
             Dim ModelList As List(Of ZendevioDirectoryCommentModel) = VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)).Select(Function(ZendevioDirectoryCommentViewModel) ZendevioDirectoryCommentViewModel.ItemModel).ToList
 
             If ModelList.Count > 0 Then
@@ -182,6 +188,7 @@ Public Class ZendevioDirectoryCommentViewModelCollection
 
                 If ParentUpdateableViewModel IsNot Nothing Then ParentUpdateableViewModel.UpdateProgress += 1
             End If
+            End Using
         End If
 
 
