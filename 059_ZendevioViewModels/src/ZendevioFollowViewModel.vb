@@ -96,7 +96,6 @@ Public Class ZendevioFollowViewModel
             Dim OriginalPropertyValue As Boolean = FollowingZendevioGroup.HasValue
             Select Case value
                 Case True
-                    FollowingZendevioGroup = Nothing
                 Case False
                     FollowingZendevioGroup = Nothing
             End Select
