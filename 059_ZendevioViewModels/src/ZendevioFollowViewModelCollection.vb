@@ -70,7 +70,7 @@ Public Class ZendevioFollowViewModelCollection
     Public Async Function UpdateListAsync(Optional ObjectStateAction As ObjectStateActionEnum = ObjectStateActionEnum.Update) As Task(Of ServerReplyContext)
         Dim ServerReply As New ServerReplyContext
 
-        Dim ZendevioFollowProxy As New ZendevioFollowProxy(UseMaster)
+        Using ZendevioFollowProxy As New ZendevioFollowProxy(UseMaster)
         Dim updatedList = (From ZendevioFollowViewModel In VmList
                           Where Not ZendevioFollowViewModel.ItemModelBase Is Nothing AndAlso
                               ZendevioFollowViewModel.ItemModelBase.IsUpdateRequired(ObjectStateAction)
@@ -78,6 +78,9 @@ Public Class ZendevioFollowViewModelCollection
 
         If updatedList.Count > 0 Then
             ServerReply = Await ZendevioFollowProxy.UpdateZendevioFollowListAsync(updatedList)
+            If Not ServerReply.Success Then
+                Return ServerReply
+            End If
 
             ' This selects by WasAddedOrModifiedOrDeleted, not IsUpdateRequired. The first failing
             ' hook returns at once, so later hooks, the progress step and the accept step are all
@@ -99,6 +102,7 @@ Public Class ZendevioFollowViewModelCollection
             End If
 
         End If
+        End Using
 
         ' These hooks run for every item, even when nothing was sent to the server.
         For Each Vm In VmList
@@ -147,8 +151,10 @@ Public Class ZendevioFollowViewModelCollection
 #Region "Subs Functions"
     'Loads a ZendevioFollowModel by ID and creates a new view model for it in the cleared VmList
     Public Async Function GetItemAsync(ID As Guid) As Task(Of ServerReplyContext)
-        Dim ServerModelReply As ServerModelReplyContext(Of ZendevioFollowModel) =
-            Await (New ZendevioFollowProxy(UseMaster)).GetZendevioFollowAsync(ID)
+        Dim ServerModelReply As ServerModelReplyContext(Of ZendevioFollowModel)
+        Using ZendevioFollowProxy As New ZendevioFollowProxy(UseMaster)
+            ServerModelReply = Await ZendevioFollowProxy.GetZendevioFollowAsync(ID)
+        End Using
 
         ' A failed reply or a missing model leaves VmList untouched, and the reply is still
         ' returned.
@@ -209,9 +215,10 @@ Public Class ZendevioFollowViewModelCollection
 
     'Loads a list of ZendevioFollowViewModels by ZendevioID (Parent Model)         
     Public Async Function GetItemsByZendevioIDAsync(ZendevioID As Guid) As Task(Of ServerModelListReplyContext(Of ZendevioFollowModel))
-        Dim ServerReply As ServerModelListReplyContext(Of ZendevioFollowModel) =
-            Await (New ZendevioFollowProxy(UseMaster)) _
-                .GetZendevioFollowByZendevioIDAsync(ZendevioID)
+        Dim ServerReply As ServerModelListReplyContext(Of ZendevioFollowModel)
+        Using ZendevioFollowProxy As New ZendevioFollowProxy(UseMaster)
+            ServerReply = Await ZendevioFollowProxy.GetZendevioFollowByZendevioIDAsync(ZendevioID)
+        End Using
 
         Await LoadListAsync(ServerReply, True)
 
@@ -230,9 +237,10 @@ Public Class ZendevioFollowViewModelCollection
 
     'Loads a list of ZendevioFollowViewModels by FollowingZendevioID (Parent Model)         
     Public Async Function GetItemsByFollowingZendevioIDAsync(FollowingZendevioID As Guid) As Task(Of ServerModelListReplyContext(Of ZendevioFollowModel))
-        Dim ServerReply As ServerModelListReplyContext(Of ZendevioFollowModel) =
-            Await (New ZendevioFollowProxy(UseMaster)) _
-                .GetZendevioFollowByFollowingZendevioIDAsync(FollowingZendevioID)
+        Dim ServerReply As ServerModelListReplyContext(Of ZendevioFollowModel)
+        Using ZendevioFollowProxy As New ZendevioFollowProxy(UseMaster)
+            ServerReply = Await ZendevioFollowProxy.GetZendevioFollowByFollowingZendevioIDAsync(FollowingZendevioID)
+        End Using
 
         Await LoadListAsync(ServerReply, True)
 
@@ -251,9 +259,10 @@ Public Class ZendevioFollowViewModelCollection
 
     'Loads a list of ZendevioFollowViewModels by FollowingZendevioGroup (Parent Model)         
     Public Async Function GetItemsByFollowingZendevioGroupAsync(FollowingZendevioGroup As Guid) As Task(Of ServerModelListReplyContext(Of ZendevioFollowModel))
-        Dim ServerReply As ServerModelListReplyContext(Of ZendevioFollowModel) =
-            Await (New ZendevioFollowProxy(UseMaster)) _
-                .GetZendevioFollowByFollowingZendevioGroupAsync(FollowingZendevioGroup)
+        Dim ServerReply As ServerModelListReplyContext(Of ZendevioFollowModel)
+        Using ZendevioFollowProxy As New ZendevioFollowProxy(UseMaster)
+            ServerReply = Await ZendevioFollowProxy.GetZendevioFollowByFollowingZendevioGroupAsync(FollowingZendevioGroup)
+        End Using
 
         Await LoadListAsync(ServerReply, True)
 
