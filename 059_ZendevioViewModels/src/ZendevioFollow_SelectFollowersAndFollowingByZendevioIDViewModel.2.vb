@@ -134,7 +134,6 @@ Public Property FollowingZendevioGroup_IsChecked() As Boolean
 		if (value = False) Then
 			FollowingZendevioGroup = Nothing
 		Else
-			FollowingZendevioGroup = Nothing
 		End If
 		RaisePropertyChanged("FollowingZendevioGroup_IsChecked")
 		RaisePropertyChanged("FollowingZendevioGroup_Visible")
@@ -208,7 +207,6 @@ Public Property FollowingZendevioID_IsChecked() As Boolean
 		if (value = False) Then
 			FollowingZendevioID = Nothing
 		Else
-			FollowingZendevioID = Nothing
 		End If
 		RaisePropertyChanged("FollowingZendevioID_IsChecked")
 		RaisePropertyChanged("FollowingZendevioID_Visible")
