@@ -25,7 +25,7 @@ Public Class ZendevioGroupMemberViewModel
         Get
             ' The match is on the integer value of the key. When no role matches, FirstOrDefault
             ' returns the default pair, whose text is Nothing.
-            Return MemberRoleEnums.Where(Function(x) CBool(CInt(x.Key) = Me.MemberRole)).FirstOrDefault
+            Return MemberRoleEnums.Where(Function(x) Me.MemberRole.HasValue AndAlso CInt(x.Key) = Me.MemberRole.Value).FirstOrDefault
         End Get
         Set(value As KeyValuePair(Of ZendevioGroupMemberModel.MemberRoleEnum, String))
             ' This goes through the MemberRole setter, so the same change tracking and
