@@ -64,7 +64,7 @@ Public Class ZendevioGroupMemberViewModelCollection
         Dim ReturnValue As ServerReplyContext
 
         ReturnValue = New ServerReplyContext
-        Dim ZendevioGroupMemberProxy As New DataProxy.ZendevioGroupMemberProxy(UseMaster)
+        Using ZendevioGroupMemberProxy As New DataProxy.ZendevioGroupMemberProxy(UseMaster)
         Dim AllItemsToAdd = VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)).Select(Function(ZendevioGroupMemberViewModel) ZendevioGroupMemberViewModel.ItemModel).ToList
         If AllItemsToAdd.Count > 0 Then
             ReturnValue = Await ZendevioGroupMemberProxy.UpdateZendevioGroupMemberListAsync(AllItemsToAdd)
@@ -106,6 +106,7 @@ Public Class ZendevioGroupMemberViewModelCollection
                 VmList.Remove(d)
             End If
         Next
+        End Using
 
         Return ReturnValue
     End Function
@@ -122,7 +123,9 @@ Public Class ZendevioGroupMemberViewModelCollection
         Dim ReturnValue As ServerModelReplyContext(Of ZendevioGroupMemberModel)
 
         'Create the new ZendevioGroupMemberViewModel using the server reply
-        ReturnValue = Await New DataProxy.ZendevioGroupMemberProxy(UseMaster).GetZendevioGroupMemberAsync(ID)
+        Using ZendevioGroupMemberProxy As New DataProxy.ZendevioGroupMemberProxy(UseMaster)
+            ReturnValue = Await ZendevioGroupMemberProxy.GetZendevioGroupMemberAsync(ID)
+        End Using
         ' The list is cleared only when the server returns a model, so a failed or empty reply
         ' keeps the current items.
         If ReturnValue.Success Then
@@ -160,7 +163,9 @@ Public Class ZendevioGroupMemberViewModelCollection
     Public Overridable Async Function GetItemsByZendevioGroupAsync(ByVal ZendevioGroup As Guid) As Task(Of ServerModelListReplyContext(Of ZendevioGroupMemberModel))
         Dim ReturnValue As ServerModelListReplyContext(Of ZendevioGroupMemberModel)
 
-        ReturnValue = Await New DataProxy.ZendevioGroupMemberProxy(UseMaster).GetZendevioGroupMemberByZendevioGroupAsync(ZendevioGroup)
+        Using ZendevioGroupMemberProxy As New DataProxy.ZendevioGroupMemberProxy(UseMaster)
+            ReturnValue = Await ZendevioGroupMemberProxy.GetZendevioGroupMemberByZendevioGroupAsync(ZendevioGroup)
+        End Using
 
         Await LoadListAsync(ReturnValue)
         ' Lookups are loaded only when this collection is not a dependency view model.
@@ -174,7 +179,9 @@ Public Class ZendevioGroupMemberViewModelCollection
     Public Overridable Async Function GetItemsByZendevioIDAsync(ByVal ZendevioID As Guid) As Task(Of ServerModelListReplyContext(Of ZendevioGroupMemberModel))
         Dim ReturnValue As ServerModelListReplyContext(Of ZendevioGroupMemberModel)
 
-        ReturnValue = Await New DataProxy.ZendevioGroupMemberProxy(UseMaster).GetZendevioGroupMemberByZendevioIDAsync(ZendevioID)
+        Using ZendevioGroupMemberProxy As New DataProxy.ZendevioGroupMemberProxy(UseMaster)
+            ReturnValue = Await ZendevioGroupMemberProxy.GetZendevioGroupMemberByZendevioIDAsync(ZendevioID)
+        End Using
 
         Await LoadListAsync(ReturnValue)
         If Not IsDependancyViewModel Then
@@ -187,7 +194,9 @@ Public Class ZendevioGroupMemberViewModelCollection
     Public Overridable Async Function GetItemsByZendevioIDZendevioGroupAsync(ByVal ZendevioID As Guid, ByVal ZendevioGroup As Guid) As Task(Of ServerModelListReplyContext(Of ZendevioGroupMemberModel))
         Dim ReturnValue As ServerModelListReplyContext(Of ZendevioGroupMemberModel)
 
-        ReturnValue = Await New DataProxy.ZendevioGroupMemberProxy(UseMaster).GetZendevioGroupMemberByZendevioIDZendevioGroupAsync(ZendevioID, ZendevioGroup)
+        Using ZendevioGroupMemberProxy As New DataProxy.ZendevioGroupMemberProxy(UseMaster)
+            ReturnValue = Await ZendevioGroupMemberProxy.GetZendevioGroupMemberByZendevioIDZendevioGroupAsync(ZendevioID, ZendevioGroup)
+        End Using
 
         Await LoadListAsync(ReturnValue)
         If Not IsDependancyViewModel Then
