@@ -515,8 +515,6 @@ Partial Public Class ZendevioGroupMember_SelectByZendevioIDViewModel
                 Dim lGuid As Nullable(Of Guid) = Nothing
                 Me.ParentZendevioGroup = lGuid
             Else
-                Dim lGuid As Nullable(Of Guid) = Nothing
-                Me.ParentZendevioGroup = lGuid
             End If
 
             RaisePropertyChanged("ParentZendevioGroup_IsChecked")
