@@ -422,14 +422,13 @@ Public Class ZendevioGroupViewModel
         End Get
         Set(value As Boolean)
             Dim OldValue As Boolean = ParentZendevioGroup IsNot Nothing
-            ' Both branches clear the parent; the old checked state is read first so
-            ' PropertyModified receives the state before the change.
+            ' Unchecking clears the parent and checking keeps the one held; the old
+            ' checked state is read first so PropertyModified receives the state before the change.
             If Value = False Then
                 ParentZendevioGroup = Nothing
                 RaisePropertyChanged("ParentZendevioGroup_IsChecked")
                 RaisePropertyChanged("ParentZendevioGroup_Visible")
             Else
-                ParentZendevioGroup = Nothing
                 RaisePropertyChanged("ParentZendevioGroup_IsChecked")
                 RaisePropertyChanged("ParentZendevioGroup_Visible")
             End If
