@@ -331,7 +331,6 @@ Partial Public Class ZendevioGroup_SelectByGroupNameViewModel
             If value = False Then
                 ParentZendevioGroup = Nothing
             Else
-                ParentZendevioGroup = Nothing
             End If
             ' Raised even when the value did not change.
             RaisePropertyChanged("ParentZendevioGroup_IsChecked")
