@@ -186,8 +186,6 @@ Partial Public Class ZendevioMemberInviteViewModel
                 Dim value As Guid? = Nothing
                 InvitedByZendevioID = value
             Else
-                Dim value As Guid? = Nothing
-                InvitedByZendevioID = value
             End If
             RaisePropertyChanged(NameOf(InvitedByZendevioID_IsChecked))
             RaisePropertyChanged(NameOf(InvitedByZendevioID_Visible))
