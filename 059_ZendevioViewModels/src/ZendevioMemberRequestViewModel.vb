@@ -96,7 +96,6 @@ Partial Public Class ZendevioMemberRequestViewModel
             If value = False Then
                 ProcessedByZendevioID = Nothing
             Else
-                ProcessedByZendevioID = Nothing
             End If
             RaisePropertyChanged()
             RaisePropertyChanged("ProcessedByZendevioID_Visible")
