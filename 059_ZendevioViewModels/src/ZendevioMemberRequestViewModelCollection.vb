@@ -81,6 +81,9 @@ Public Class ZendevioMemberRequestViewModelCollection
 				If Listx.Count > 0 Then
 
 					ServerReply = Await DataProxy.UpdateZendevioMemberRequestListAsync(Listx)
+					If Not ServerReply.Success Then
+						Return ServerReply
+					End If
 
 					'Not using Updates to self because procedure is made up of standard updates to self and where list changes only made then
 					' passing it on for audit and logging
