@@ -51,7 +51,10 @@ Public Class ZendevioPostMediaViewModelCollection
   End Property
 
   Public Async Function GetItemAsync(ID As Guid) As Task(Of ServerReplyContext)
-    Dim ModelServerReply As ServerModelReplyContext(Of ZendevioPostMediaModel) = Await New ZendevioPostMediaProxy(UseMaster).GetZendevioPostMediaAsync(ID)
+    Dim ModelServerReply As ServerModelReplyContext(Of ZendevioPostMediaModel)
+    Using ZendevioPostMediaProxy As New ZendevioPostMediaProxy(UseMaster)
+      ModelServerReply = Await ZendevioPostMediaProxy.GetZendevioPostMediaAsync(ID)
+    End Using
 
     'Success returned
     If ModelServerReply.Success AndAlso ModelServerReply.Model IsNot Nothing Then
@@ -96,7 +99,9 @@ Public Class ZendevioPostMediaViewModelCollection
   Public Async Function GetItemsByZendevioPostAsync(ZendevioPost As Guid) As Task(Of ServerModelListReplyContext(Of ZendevioPostMediaModel))
     Dim ListServerReply As ServerModelListReplyContext(Of ZendevioPostMediaModel)
 
-    ListServerReply = Await New ZendevioPostMediaProxy(UseMaster).GetZendevioPostMediaByZendevioPostAsync(ZendevioPost)
+    Using ZendevioPostMediaProxy As New ZendevioPostMediaProxy(UseMaster)
+      ListServerReply = Await ZendevioPostMediaProxy.GetZendevioPostMediaByZendevioPostAsync(ZendevioPost)
+    End Using
 
     Await LoadListAsync(ListServerReply)
 
@@ -157,13 +162,18 @@ Public Class ZendevioPostMediaViewModelCollection
   Public Async Function UpdateListAsync(Optional ObjectStateAction As ObjectStateActionEnum = ObjectStateActionEnum.ActiveObjects) As Task(Of ServerReplyContext)
     Dim ServerReply As New ServerReplyContext
 
-    Dim ZendevioPostMediaProxy As New ZendevioPostMediaProxy(UseMaster)
     ' Models are gathered before the server call and sent in a single list update.
     Dim OriginalModels = (From ViewModel As ZendevioPostMediaViewModel In VmList
                           Where ViewModel.ItemModelBase IsNot Nothing AndAlso ViewModel.ItemModelBase.IsUpdateRequired(ObjectStateAction)).Select(Function(ZendevioPostMediaViewModel) ZendevioPostMediaViewModel.ItemModel).ToList
 
     If OriginalModels.Count > 0 Then
-      ServerReply = Await ZendevioPostMediaProxy.UpdateZendevioPostMediaListAsync(OriginalModels)
+      Using ZendevioPostMediaProxy As New ZendevioPostMediaProxy(UseMaster)
+        ServerReply = Await ZendevioPostMediaProxy.UpdateZendevioPostMediaListAsync(OriginalModels)
+      End Using
+
+      If ServerReply.Success = False Then
+        Return ServerReply
+      End If
 
       'Process Save Items
       For Each ViewModel In (From ViewModel1 As ZendevioPostMediaViewModel In VmList
