@@ -179,6 +179,7 @@ Partial Public Class TeacherViewModel
           Return Nothing
         Else
           If m_TeacherContract_TeacherContractLK Is Nothing OrElse m_TeacherContract_TeacherContractLK.ID <> Me.TeacherContract Then
+            m_TeacherContract_TeacherContractLK = Nothing
             For Each obj As LKTeacherContractViewModel In Me.TeacherContractLK
               If obj.ID = Me.TeacherContract Then
                 m_TeacherContract_TeacherContractLK = obj
@@ -311,6 +312,7 @@ Partial Public Class TeacherViewModel
           Return Nothing
         Else
           If m_LineManager_TeacherLK Is Nothing OrElse m_LineManager_TeacherLK.ID <> Me.LineManager Then
+            m_LineManager_TeacherLK = Nothing
             For Each obj As LKTeacherViewModel In Me.TeacherLK
               If obj.ID = Me.LineManager Then
                 m_LineManager_TeacherLK = obj
