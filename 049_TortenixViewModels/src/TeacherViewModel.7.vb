@@ -608,6 +608,7 @@ Partial Public Class TeacherViewModel
                 ' stored ID. For example, a stored 5 with a cached item of ID 5 skips the
                 ' loop.
                 If m_BOPALocalAuthority_LocalAuthorityLK Is Nothing OrElse m_BOPALocalAuthority_LocalAuthorityLK.ID <> BOPALocalAuthority Then
+                    m_BOPALocalAuthority_LocalAuthorityLK = Nothing
                     ' This is a linear scan. If the list holds duplicate IDs, the first match
                     ' is the one used.
                     For Each lk As LKLocalAuthorityViewModel In LocalAuthorityLK
@@ -792,6 +793,7 @@ Partial Public Class TeacherViewModel
                 ' An unloaded JobRoleLK list gives Nothing without disturbing the cache.
                 If JobRoleLK Is Nothing Then Return Nothing
                 If m_JobRole_JobRoleLK Is Nothing OrElse m_JobRole_JobRoleLK.ID <> JobRole Then
+                    m_JobRole_JobRoleLK = Nothing
                     For Each lk As LKJobRoleViewModel In JobRoleLK
                         If lk.ID = JobRole Then
                             m_JobRole_JobRoleLK = lk
