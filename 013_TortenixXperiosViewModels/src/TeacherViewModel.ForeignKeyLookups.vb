@@ -8,6 +8,7 @@ Partial Public Class TeacherViewModel
             If AreaLK Is Nothing Then Return Nothing
             ' The cached entry is kept while its ID equals Area; otherwise the list is searched again.
             If m_Area_AreaLK Is Nothing OrElse m_Area_AreaLK.ID <> Area Then
+                m_Area_AreaLK = Nothing
                 For Each lookupItem As LKAreaViewModel In AreaLK
                     If lookupItem.ID = Area Then
                         m_Area_AreaLK = lookupItem
@@ -33,6 +34,7 @@ Partial Public Class TeacherViewModel
             If FacultyLK Is Nothing Then Return Nothing
             ' The cached entry is kept while its ID equals Faculty; otherwise the list is searched again.
             If m_Faculty_FacultyLK Is Nothing OrElse m_Faculty_FacultyLK.ID <> Faculty Then
+                m_Faculty_FacultyLK = Nothing
                 For Each lookupItem As LKFacultyViewModel In FacultyLK
                     If lookupItem.ID = Faculty Then
                         m_Faculty_FacultyLK = lookupItem
@@ -58,6 +60,7 @@ Partial Public Class TeacherViewModel
             If JobRoleLK Is Nothing Then Return Nothing
             ' The cached entry is kept while its ID equals JobRole; otherwise the list is searched again.
             If m_JobRole_JobRoleLK Is Nothing OrElse m_JobRole_JobRoleLK.ID <> JobRole Then
+                m_JobRole_JobRoleLK = Nothing
                 For Each lookupItem As LKJobRoleViewModel In JobRoleLK
                     If lookupItem.ID = JobRole Then
                         m_JobRole_JobRoleLK = lookupItem
@@ -83,6 +86,7 @@ Partial Public Class TeacherViewModel
             If TeacherLK Is Nothing Then Return Nothing
             ' The cached entry is kept while its ID equals LineManager; otherwise the list is searched again.
             If m_LineManager_TeacherLK Is Nothing OrElse m_LineManager_TeacherLK.ID <> LineManager Then
+                m_LineManager_TeacherLK = Nothing
                 For Each lookupItem As LKTeacherViewModel In TeacherLK
                     If lookupItem.ID = LineManager Then
                         m_LineManager_TeacherLK = lookupItem
