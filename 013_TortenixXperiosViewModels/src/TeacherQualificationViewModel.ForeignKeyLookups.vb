@@ -7,6 +7,7 @@ Partial Public Class TeacherQualificationViewModel
             If TeacherLK Is Nothing Then Return Nothing
             ' The cached entry is kept while its ID equals TeacherID; otherwise the list is searched again.
             If m_TeacherID_TeacherLK Is Nothing OrElse m_TeacherID_TeacherLK.ID <> TeacherID Then
+                m_TeacherID_TeacherLK = Nothing
                 For Each lookupItem As LKTeacherViewModel In TeacherLK
                     If lookupItem.ID = TeacherID Then
                         m_TeacherID_TeacherLK = lookupItem
