@@ -136,7 +136,7 @@ Partial Public Class TeacherViewModel
         ' With no resolved faculty the null-conditional yields Nothing, which converts to False
         ' for this Boolean property. A missing faculty therefore reads the same as one that is
         ' not archived.
-        Return Faculty_FacultyLK?.Archive
+        Return If(Faculty_FacultyLK?.Archive, False)
       End If
     End Get
   End Property
@@ -271,7 +271,7 @@ Partial Public Class TeacherViewModel
       Else
         ' With no resolved contract this converts Nothing to False, the same as a contract that
         ' is not archived.
-        Return TeacherContract_TeacherContractLK?.Archive
+        Return If(TeacherContract_TeacherContractLK?.Archive, False)
       End If
     End Get
   End Property
@@ -568,7 +568,7 @@ Partial Public Class TeacherViewModel
       Else
         ' With no resolved line manager this yields Nothing, which converts to 0 for the Integer
         ' return. No manager therefore reads the same as contract basis 0.
-        Return LineManager_TeacherLK?.ContractBasis
+        Return If(LineManager_TeacherLK?.ContractBasis, 0)
       End If
     End Get
   End Property
@@ -638,7 +638,7 @@ Partial Public Class TeacherViewModel
       Else
         ' With no resolved manager this converts Nothing to False, the same as an unqualified
         ' manager.
-        Return LineManager_TeacherLK?.QualifiedTeacher
+        Return If(LineManager_TeacherLK?.QualifiedTeacher, False)
       End If
     End Get
   End Property
