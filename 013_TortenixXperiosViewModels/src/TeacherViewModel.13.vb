@@ -21,9 +21,10 @@ Partial Public Class TeacherViewModel
 
         If Me.LookupsLoaded = False Then
             ' The flag is set before the first await, so a call that arrives while loading is
-            ' underway skips the fetches. A failed fetch is never retried, because the flag
-            ' stays set.
+            ' underway skips the fetches. A failed reply is not retried, because the flag
+            ' stays set; if a fetch throws, the flag is cleared so a later call loads again.
             Me.LookupsLoaded = True
+            Try
 
             'load the teacher specific lookups first
             Dim lkAct = Await (New ActivityProxy(UseMaster, False)).ActivityLookupAsync("").ConfigureAwait(False)
@@ -118,6 +119,10 @@ Partial Public Class TeacherViewModel
                 Me.TeachingContractLK = New List(Of LKTeachingContractViewModel)
             End If
             Me.RaisePropertyChanged(NameOf(AvailableTeachingContractLK))
+            Catch
+                Me.LookupsLoaded = False
+                Throw
+            End Try
         End If
 
         'await native here
