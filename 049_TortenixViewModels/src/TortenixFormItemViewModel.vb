@@ -1386,11 +1386,11 @@ Public Class TortenixFormItemViewModel
         NextItem.SequenceNo = oldvalue
       Else
 
-        ' Reached when nothing has a higher number. Tied items are each lowered by one. The
-        ' filter reads Me.SequenceNo lazily, so once this item is decremented, later ties no
-        ' longer match. A Byte at 0 cannot go lower, and the subtraction throws
+        ' Reached when nothing has a higher number. Tied items are each lowered by one. Each
+        ' element is compared with the number this item had before the shuffle, so every tied
+        ' item is renumbered. A Byte at 0 cannot go lower, and the subtraction throws
         ' OverflowException.
-        For Each Item In Me.ParentCollection.vmFilteredList.Where(Function(x) x.SequenceNo = Me.SequenceNo)
+        For Each Item In Me.ParentCollection.vmFilteredList.Where(Function(x) x.SequenceNo = oldvalue).ToList()
           Item.SequenceNo = Item.SequenceNo - 1
         Next
 
