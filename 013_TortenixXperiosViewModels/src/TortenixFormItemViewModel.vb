@@ -1496,10 +1496,9 @@ Partial Public Class TortenixFormItemViewModel
       Else
         'This is the lowest SequenceNo on the list so just increment the SequenceNo of all the items so this item drops to bottom of list
         Dim idx As Integer = 1
-        ' Where is evaluated lazily inside this loop, so each item is tested against
-        ' Me.SequenceNo as it stands when that item is reached. Items already moved by the loop
-        ' change what later items are compared with.
-        For Each itm In Me.ParentCollection.VmFilteredList.Where(Function(x) x.SequenceNo = Me.SequenceNo)
+        ' Each item is compared with the number this item had before the shuffle, so every
+        ' tied item is renumbered.
+        For Each itm In Me.ParentCollection.VmFilteredList.Where(Function(x) x.SequenceNo = MyCurRank).ToList()
           ' A sum above 255 does not fit in a Byte and throws OverflowException. The
           ' ArithmeticException handler below catches it.
           itm.SequenceNo += idx
@@ -1522,7 +1521,7 @@ Partial Public Class TortenixFormItemViewModel
         Me.SequenceNo = NewTortenixForm.SequenceNo
         NewTortenixForm.SequenceNo = MyCurRank
       Else
-        For Each itm In Me.ParentCollection.VmFilteredList.Where(Function(x) x.SequenceNo = Me.SequenceNo)
+        For Each itm In Me.ParentCollection.VmFilteredList.Where(Function(x) x.SequenceNo = MyCurRank).ToList()
           ' Going below 0 does not fit in a Byte and throws OverflowException. The handler below
           ' catches it.
           itm.SequenceNo -= 1
