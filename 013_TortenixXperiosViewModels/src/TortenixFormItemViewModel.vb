@@ -1453,10 +1453,9 @@ Partial Public Class TortenixFormItemViewModel
       Case NameOf(Me.TortenixFormItemType)
         Me.RaisePropertyChanged(NameOf(Me.FormItemTypeDetailDsc))
       Case NameOf(Me.SequenceNo)
-        ' ParentCollection is used here with no check, so SequenceNo can only be changed on an
-        ' item that has a parent collection. The notification lets a view bound to the ordered
-        ' list re-sort.
-        Me.ParentCollection.RaisePropertyChanged(NameOf(Me.ParentCollection.VmFilteredList))
+        ' An item with no parent collection skips this notification. The notification lets a
+        ' view bound to the ordered list re-sort.
+        Me.ParentCollection?.RaisePropertyChanged(NameOf(Me.ParentCollection.VmFilteredList))
       Case Else
 
     End Select
