@@ -151,7 +151,7 @@ Public Partial Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             End If
-            Return Me.Booker_BookerLK?.Individual
+            Return If(Me.Booker_BookerLK?.Individual, False)
         End Get
     End Property
 
@@ -195,7 +195,7 @@ Public Partial Class TuitionApplicantViewModel
             End If
             ' Integer result from the lookup. Booker_ContactCategory_Visible compares it with
             ' ContactCategoryEnum.NotSet to decide emptiness.
-            Return Me.Booker_BookerLK?.ContactCategory
+            Return If(Me.Booker_BookerLK?.ContactCategory, 0)
         End Get
     End Property
 
