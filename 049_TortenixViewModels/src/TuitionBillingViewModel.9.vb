@@ -136,6 +136,7 @@ Partial Public Class TuitionBillingViewModel
                     If Not m_Bursary2_BursaryLK Is Nothing AndAlso m_Bursary2_BursaryLK.ID = Me.Bursary2 Then
                         'nothing changed, use the model object already retrieved
                     ElseIf Me.ParentCollection IsNot Nothing Then
+                        m_Bursary2_BursaryLK = Nothing
                         For Each LKbur In Me.ParentCollection.BursaryLK
                             If LKbur.ID = Me.Bursary2 Then
                                 m_Bursary2_BursaryLK = LKbur
@@ -143,6 +144,7 @@ Partial Public Class TuitionBillingViewModel
                             End If
                         Next
                     Else
+                        m_Bursary2_BursaryLK = Nothing
                         For Each LKbur In Me.BursaryLK
                             If LKbur.ID = Me.Bursary2 Then
                                 m_Bursary2_BursaryLK = LKbur
