@@ -293,6 +293,7 @@ Partial Public Class TuitionBillingViewModel
                     If Not m_Remission_RemissionLK Is Nothing AndAlso m_Remission_RemissionLK.ID = Me.Remission Then
                         'nothing changed, use the model object already retrieved
                     ElseIf Me.ParentCollection IsNot Nothing Then
+                        m_Remission_RemissionLK = Nothing
                         For Each LKbur In Me.ParentCollection.RemissionLK
                             If LKbur.ID = Me.Remission Then
                                 m_Remission_RemissionLK = LKbur
@@ -300,6 +301,7 @@ Partial Public Class TuitionBillingViewModel
                             End If
                         Next
                     Else
+                        m_Remission_RemissionLK = Nothing
                         For Each LKbur In Me.RemissionLK
                             If LKbur.ID = Me.Remission Then
                                 m_Remission_RemissionLK = LKbur
