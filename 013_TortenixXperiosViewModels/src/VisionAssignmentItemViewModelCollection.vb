@@ -637,13 +637,15 @@ Public Class VisionAssignmentItemViewModelCollection
                 Next
                 VisionWorkflowItemLK = lResult
             Else
-                ' A failed fetch leaves an empty list. The flag below is still set, so later calls
-                ' do not retry.
+                ' A failed fetch leaves an empty list and returns False below without setting the
+                ' flag, so a later call fetches again.
                 VisionWorkflowItemLK = New List(Of LKVisionWorkflowItemViewModel)
             End If
             ' Bound views recompute the filtered list and display name from the new lookup list.
             RaisePropertyChanged("AvailableVisionWorkflowItemLK")
+            RaisePropertyChanged("VisionWorkflowItemLK")
             RaisePropertyChanged("VisionWorkflowItem_DisplayName")
+            If Not lReply.Success Then Return False
 
         End If
 
