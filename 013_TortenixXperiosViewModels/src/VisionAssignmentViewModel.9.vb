@@ -413,7 +413,7 @@ Partial Public Class VisionAssignmentViewModel
             If (Bootstrapper.IsDesignMode) Then
                 Return False
             End If
-            Return Me.Partner_TeacherLK?.VisionModerator
+            Return If(Me.Partner_TeacherLK?.VisionModerator, False)
         End Get
     End Property
 
@@ -462,7 +462,7 @@ Partial Public Class VisionAssignmentViewModel
             If (Bootstrapper.IsDesignMode) Then
                 Return False
             End If
-            Return Me.Partner_TeacherLK?.VisionAdministrator
+            Return If(Me.Partner_TeacherLK?.VisionAdministrator, False)
         End Get
     End Property
 
@@ -935,7 +935,7 @@ Partial Public Class VisionAssignmentViewModel
                 ' Design mode returns 0 so the designer does not depend on a loaded teacher.
                 Return 0
             End If
-            Return Me.Partner_TeacherLK?.EWCRegistrationCategory
+            Return If(Me.Partner_TeacherLK?.EWCRegistrationCategory, 0)
         End Get
     End Property
 
