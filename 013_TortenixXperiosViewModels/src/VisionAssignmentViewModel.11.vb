@@ -563,7 +563,7 @@ Partial Public Class VisionAssignmentViewModel
     <VSEditor("tblContact", "BlockAllCommunication")>
     Public ReadOnly Property Partner_BlockAllCommunication As Boolean
         Get
-            If Bootstrapper.IsDesignMode Then Return False Else Return Partner_TeacherLK?.BlockAllCommunication
+            If Bootstrapper.IsDesignMode Then Return False Else Return If(Partner_TeacherLK?.BlockAllCommunication, False)
         End Get
     End Property
 
@@ -643,7 +643,7 @@ Partial Public Class VisionAssignmentViewModel
         Get
             ' The design-time date is a real date, not the default Date value, so the
             ' list-view blank test never hides it in the designer.
-            If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000") Else Return VisionPeriod_VisionPeriodLK?.FromDate
+            If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000") Else Return If(VisionPeriod_VisionPeriodLK?.FromDate, Date.MinValue)
         End Get
     End Property
 
@@ -693,7 +693,7 @@ Partial Public Class VisionAssignmentViewModel
         Get
             ' This is the same design-time rule as From Date: a fixed non-default date keeps
             ' the field visible in the designer.
-            If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000") Else Return VisionPeriod_VisionPeriodLK?.ToDate
+            If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000") Else Return If(VisionPeriod_VisionPeriodLK?.ToDate, Date.MinValue)
         End Get
     End Property
 
