@@ -307,13 +307,15 @@ Partial Public Class VisionAssignmentViewModel
         Get
             If Moderator.HasValue Then
                 ' When the owning record card is exactly a TeacherViewModel, that teacher's
-                ' lookup row is returned as the moderator without comparing its ID to
-                ' Moderator. The cache is neither read nor written on this path. The type test
-                ' is an exact match, so a subclass of TeacherViewModel falls through to the
-                ' list search below.
+                ' lookup row is returned as the moderator when its ID equals Moderator. The
+                ' cache is neither read nor written on this path. The type test is an exact
+                ' match, so a subclass of TeacherViewModel falls through to the list search
+                ' below.
                 If (ParentCollection IsNot Nothing) AndAlso
                     (ParentCollection.ParentRecordCardViewModel IsNot Nothing) AndAlso
-                    (ParentCollection.ParentRecordCardViewModel.GetType Is GetType(TeacherViewModel)) Then
+                    (ParentCollection.ParentRecordCardViewModel.GetType Is GetType(TeacherViewModel)) AndAlso
+                    (DirectCast(ParentCollection.ParentRecordCardViewModel, TeacherViewModel).LKTeacherViewModel IsNot Nothing) AndAlso
+                    (DirectCast(ParentCollection.ParentRecordCardViewModel, TeacherViewModel).LKTeacherViewModel.ID = Moderator) Then
                     Return DirectCast(ParentCollection.ParentRecordCardViewModel, TeacherViewModel).LKTeacherViewModel
                 ElseIf (ParentCollection IsNot Nothing) AndAlso (ParentCollection.TeacherLK Is Nothing) Then
                     Return Nothing
