@@ -634,10 +634,13 @@ Partial Public Class VisionAssignmentViewModel
     Public Property TeacherID_TeacherLK As LKTeacherViewModel
         Get
             ' This resolves the same way as the period lookup, keyed on TeacherID. A collection
-            ' owned by a TeacherViewModel card supplies that card's record directly.
+            ' owned by a TeacherViewModel card supplies that card's record directly when its ID
+            ' equals TeacherID.
             If Me.ParentCollection IsNot Nothing AndAlso
                Me.ParentCollection.ParentRecordCardViewModel IsNot Nothing AndAlso
-               Me.ParentCollection.ParentRecordCardViewModel.GetType Is GetType(TeacherViewModel) Then
+               Me.ParentCollection.ParentRecordCardViewModel.GetType Is GetType(TeacherViewModel) AndAlso
+               CType(Me.ParentCollection.ParentRecordCardViewModel, TeacherViewModel).LKTeacherViewModel IsNot Nothing AndAlso
+               CType(Me.ParentCollection.ParentRecordCardViewModel, TeacherViewModel).LKTeacherViewModel.ID = Me.TeacherID Then
                 Return CType(Me.ParentCollection.ParentRecordCardViewModel, TeacherViewModel).LKTeacherViewModel
             ElseIf Me.ParentCollection IsNot Nothing AndAlso Me.ParentCollection.TeacherLK Is Nothing Then
                 Return Nothing
