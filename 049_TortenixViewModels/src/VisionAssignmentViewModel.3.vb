@@ -85,6 +85,7 @@ Partial Public Class VisionAssignmentViewModel
             ' for again only when the field is empty or the ID has changed, so a direct change to
             ' VisionPeriod is picked up on the next read.
             If Me.m_VisionPeriod_VisionPeriodLK Is Nothing OrElse Me.m_VisionPeriod_VisionPeriodLK.ID <> Me.VisionPeriod Then
+                Me.m_VisionPeriod_VisionPeriodLK = Nothing
                 If Me.ParentCollection IsNot Nothing Then
                     ' This is a linear search, and the first entry with a matching ID wins.
                     For Each x As LKVisionPeriodViewModel In Me.ParentCollection.VisionPeriodLK
@@ -469,6 +470,7 @@ Partial Public Class VisionAssignmentViewModel
             ' The record is searched for again only when the cache is empty or its ID no longer
             ' equals VisionWorkflow.
             If Me.m_VisionWorkflow_VisionWorkflowLK Is Nothing OrElse Me.m_VisionWorkflow_VisionWorkflowLK.ID <> Me.VisionWorkflow Then
+                Me.m_VisionWorkflow_VisionWorkflowLK = Nothing
                 If Me.ParentCollection IsNot Nothing Then
                     For Each x As LKVisionWorkflowViewModel In Me.ParentCollection.VisionWorkflowLK
                         If x.ID = Me.VisionWorkflow Then
@@ -650,6 +652,7 @@ Partial Public Class VisionAssignmentViewModel
             ' The record is searched for again only when the cache is empty or its ID no longer
             ' equals TeacherID.
             If Me.m_TeacherID_TeacherLK Is Nothing OrElse Me.m_TeacherID_TeacherLK.ID <> Me.TeacherID Then
+                Me.m_TeacherID_TeacherLK = Nothing
                 If Me.ParentCollection IsNot Nothing Then
                     For Each x As LKTeacherViewModel In Me.ParentCollection.TeacherLK
                         If x.ID = Me.TeacherID Then
