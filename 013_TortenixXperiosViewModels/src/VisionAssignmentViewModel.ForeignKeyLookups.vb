@@ -8,6 +8,7 @@ Partial Public Class VisionAssignmentViewModel
             If TeacherLK Is Nothing Then Return Nothing
             ' The cached entry is kept while its ID equals Moderator; otherwise the list is searched again.
             If m_Moderator_TeacherLK Is Nothing OrElse m_Moderator_TeacherLK.ID <> Moderator Then
+                m_Moderator_TeacherLK = Nothing
                 For Each lookupItem As LKTeacherViewModel In TeacherLK
                     If lookupItem.ID = Moderator Then
                         m_Moderator_TeacherLK = lookupItem
@@ -37,6 +38,7 @@ Partial Public Class VisionAssignmentViewModel
             If TeacherLK Is Nothing Then Return Nothing
             ' The cached entry is kept while its ID equals Partner; otherwise the list is searched again.
             If m_Partner_TeacherLK Is Nothing OrElse m_Partner_TeacherLK.ID <> Partner Then
+                m_Partner_TeacherLK = Nothing
                 For Each lookupItem As LKTeacherViewModel In TeacherLK
                     If lookupItem.ID = Partner Then
                         m_Partner_TeacherLK = lookupItem
@@ -65,6 +67,7 @@ Partial Public Class VisionAssignmentViewModel
             If TeacherLK Is Nothing Then Return Nothing
             ' The cached entry is kept while its ID equals TeacherID; otherwise the list is searched again.
             If m_TeacherID_TeacherLK Is Nothing OrElse m_TeacherID_TeacherLK.ID <> TeacherID Then
+                m_TeacherID_TeacherLK = Nothing
                 For Each lookupItem As LKTeacherViewModel In TeacherLK
                     If lookupItem.ID = TeacherID Then
                         m_TeacherID_TeacherLK = lookupItem
@@ -93,6 +96,7 @@ Partial Public Class VisionAssignmentViewModel
             If VisionPeriodLK Is Nothing Then Return Nothing
             ' The cached entry is kept while its ID equals VisionPeriod; otherwise the list is searched again.
             If m_VisionPeriod_VisionPeriodLK Is Nothing OrElse m_VisionPeriod_VisionPeriodLK.ID <> VisionPeriod Then
+                m_VisionPeriod_VisionPeriodLK = Nothing
                 For Each lookupItem As LKVisionPeriodViewModel In VisionPeriodLK
                     If lookupItem.ID = VisionPeriod Then
                         m_VisionPeriod_VisionPeriodLK = lookupItem
@@ -121,6 +125,7 @@ Partial Public Class VisionAssignmentViewModel
             If VisionWorkflowLK Is Nothing Then Return Nothing
             ' The cached entry is kept while its ID equals VisionWorkflow; otherwise the list is searched again.
             If m_VisionWorkflow_VisionWorkflowLK Is Nothing OrElse m_VisionWorkflow_VisionWorkflowLK.ID <> VisionWorkflow Then
+                m_VisionWorkflow_VisionWorkflowLK = Nothing
                 For Each lookupItem As LKVisionWorkflowViewModel In VisionWorkflowLK
                     If lookupItem.ID = VisionWorkflow Then
                         m_VisionWorkflow_VisionWorkflowLK = lookupItem
