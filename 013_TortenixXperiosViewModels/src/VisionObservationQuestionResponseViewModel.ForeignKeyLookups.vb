@@ -7,6 +7,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
             If VisionObservationCategoryResponseLK Is Nothing Then Return Nothing
             ' The cached entry is kept while its ID equals VisionObservationCategoryResponse; otherwise the list is searched again.
             If m_VisionObservationCategoryResponse_VisionObservationCategoryResponseLK Is Nothing OrElse m_VisionObservationCategoryResponse_VisionObservationCategoryResponseLK.ID <> VisionObservationCategoryResponse Then
+                m_VisionObservationCategoryResponse_VisionObservationCategoryResponseLK = Nothing
                 For Each lookupItem As LKVisionObservationCategoryResponseViewModel In VisionObservationCategoryResponseLK
                     If lookupItem.ID = VisionObservationCategoryResponse Then
                         m_VisionObservationCategoryResponse_VisionObservationCategoryResponseLK = lookupItem
@@ -35,6 +36,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
             If VisionObservationQuestionLK Is Nothing Then Return Nothing
             ' The cached entry is kept while its ID equals VisionObservationQuestion; otherwise the list is searched again.
             If m_VisionObservationQuestion_VisionObservationQuestionLK Is Nothing OrElse m_VisionObservationQuestion_VisionObservationQuestionLK.ID <> VisionObservationQuestion Then
+                m_VisionObservationQuestion_VisionObservationQuestionLK = Nothing
                 For Each lookupItem As LKVisionObservationQuestionViewModel In VisionObservationQuestionLK
                     If lookupItem.ID = VisionObservationQuestion Then
                         m_VisionObservationQuestion_VisionObservationQuestionLK = lookupItem
