@@ -12,7 +12,7 @@ Public Class ConnectionManager
     Using ConnectionManagerProxy As New ConnectionManagerProxy
       Dim ReplyContext = Await ConnectionManagerProxy.GetMaintenanceModeDateTimeAsync
       If ReplyContext.Success Then
-        _DateTime = ReplyContext.ReplyObject.Value
+        _DateTime = ReplyContext.ReplyObject.GetValueOrDefault()
       Else
         ' A failed reply is passed back unchanged, and the cached maintenance time and console
         ' text are left as they were.
