@@ -26,6 +26,7 @@ Partial Public MustInherit Class DatabaseManagerViewModel
     Public Async Function ValidateLocalDataConnectionAsync(ByVal PIN As Int32) As Task(Of ServerReplyContext)
         ' Any open database and its background work are closed first, and this waits until no sync
         ' is in progress.
+        Dim PreviousCustomer = XperiosViewModel.CurrentCustomer
         Await CloseDatabaseAsync()
 
         Dim ReplyContext As New ServerReplyContext
@@ -75,25 +76,25 @@ Partial Public MustInherit Class DatabaseManagerViewModel
             DestCustomer.CustomerNoTxt = SrcCustomer.CustomerNoTxt
             DestCustomer.CustomerPrefix = SrcCustomer.CustomerPrefix
             DestCustomer.DatabaseMinorVersion = SrcCustomer.DatabaseMinorVersion
-            DestCustomer.DatabasePassword = XperiosViewModel.CurrentCustomer.DatabasePassword
-            DestCustomer.DatabasePool = XperiosViewModel.CurrentCustomer.DatabasePool
-            DestCustomer.Status = XperiosViewModel.CurrentCustomer.Status
-            DestCustomer.CustomerSuffix = XperiosViewModel.CurrentCustomer.CustomerSuffix
+            DestCustomer.DatabasePassword = PreviousCustomer.DatabasePassword
+            DestCustomer.DatabasePool = PreviousCustomer.DatabasePool
+            DestCustomer.Status = PreviousCustomer.Status
+            DestCustomer.CustomerSuffix = PreviousCustomer.CustomerSuffix
             ' Unlike the online path, the text message allowance is set to zero here rather than
             ' copied.
             DestCustomer.AvailableTextMsgs = 0
-            DestCustomer.PaymentProvider = XperiosViewModel.CurrentCustomer.PaymentProvider
-            DestCustomer.PaymentProviderAPIUrl = XperiosViewModel.CurrentCustomer.PaymentProviderAPIUrl
-            DestCustomer.PaymentProviderClientKey = XperiosViewModel.CurrentCustomer.PaymentProviderClientKey
-            DestCustomer.PaymentProviderPassword = XperiosViewModel.CurrentCustomer.PaymentProviderPassword
-            DestCustomer.PaymentProviderPortalUrl = XperiosViewModel.CurrentCustomer.PaymentProviderPortalUrl
-            DestCustomer.PaymentProviderRef = XperiosViewModel.CurrentCustomer.PaymentProviderRef
-            DestCustomer.PaymentProviderServiceKey = XperiosViewModel.CurrentCustomer.PaymentProviderServiceKey
-            DestCustomer.SQLServer = XperiosViewModel.CurrentCustomer.SQLServer
-            DestCustomer.APIKey0 = XperiosViewModel.CurrentCustomer.APIKey0
-            DestCustomer.APIKey1 = XperiosViewModel.CurrentCustomer.APIKey1
-            DestCustomer.APIKey2 = XperiosViewModel.CurrentCustomer.APIKey2
-            DestCustomer.MailDomain = XperiosViewModel.CurrentCustomer.MailDomain
+            DestCustomer.PaymentProvider = PreviousCustomer.PaymentProvider
+            DestCustomer.PaymentProviderAPIUrl = PreviousCustomer.PaymentProviderAPIUrl
+            DestCustomer.PaymentProviderClientKey = PreviousCustomer.PaymentProviderClientKey
+            DestCustomer.PaymentProviderPassword = PreviousCustomer.PaymentProviderPassword
+            DestCustomer.PaymentProviderPortalUrl = PreviousCustomer.PaymentProviderPortalUrl
+            DestCustomer.PaymentProviderRef = PreviousCustomer.PaymentProviderRef
+            DestCustomer.PaymentProviderServiceKey = PreviousCustomer.PaymentProviderServiceKey
+            DestCustomer.SQLServer = PreviousCustomer.SQLServer
+            DestCustomer.APIKey0 = PreviousCustomer.APIKey0
+            DestCustomer.APIKey1 = PreviousCustomer.APIKey1
+            DestCustomer.APIKey2 = PreviousCustomer.APIKey2
+            DestCustomer.MailDomain = PreviousCustomer.MailDomain
             ' CurrentCustomer is swapped for the rebuilt record only after every field has been
             ' filled in.
             XperiosViewModel.CurrentCustomer = DestCustomer
