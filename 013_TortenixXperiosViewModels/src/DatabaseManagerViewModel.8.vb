@@ -112,7 +112,7 @@ Partial Public Class DatabaseManagerViewModel
             End If
 
             For Idx As Integer = 1 To 15
-                If LocalDatabase.ForceResync OrElse LocalDatabase.CancellationTokenSource?.IsCancellationRequested = True Then
+                If Not LocalDatabase.SyncInProgress AndAlso (LocalDatabase.ForceResync OrElse LocalDatabase.CancellationTokenSource?.IsCancellationRequested = True) Then
                     Exit For
                 Else
                     Await Task.Delay(1000)
