@@ -76,7 +76,7 @@ Partial Public Class DatabaseManagerViewModel
                         DisplayMessage("Reset data cache", $"Process cannot be started at this time due to the following issue - {ResultCache.ErrorContext.Message}")
                         LocalDatabase.SyncInProgress = False
                         XperiosViewModel.ConsoleViewModel.CurrentProcess = XperiosLanguage.GetLanguageString("Uptodate_Label", "All data is NOT up to date")
-                        Return New ServerReplyContext
+                        Return ResultCache.ToServerReplyContext
                     End If
 
                     ' On True, the sync time is read back from the reset database and the
