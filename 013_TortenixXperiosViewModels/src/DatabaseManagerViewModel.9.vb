@@ -84,7 +84,8 @@ Partial Public Class DatabaseManagerViewModel
                     If ResultCache.ReplyObject = True Then
                         Dim TmpDateServerReply As ServerObjectReplyContext(Of DateTime) = LocalDatabase.GetLastSyncDateTime
                         If Not TmpDateServerReply.Success Then
-                            Return TmpDateServerReply.ToServerReplyContext
+                            ServerReply = TmpDateServerReply.ToServerReplyContext
+                            GoTo FinishProcess
                         End If
                         LastSyncDateTime = TmpDateServerReply.ReplyObject
                         Dim Response As ServerObjectReplyContext(Of DatabaseCacheModel) = Await CacheProxy.GetCacheChangedListAsync(LastSyncDateTime, XperiosViewModel.CurrentCustomerModel.CustomerNo <> 100001)
