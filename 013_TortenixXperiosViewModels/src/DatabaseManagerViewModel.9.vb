@@ -186,7 +186,7 @@ Partial Public Class DatabaseManagerViewModel
                                     GoTo FinishProcess
                                 End If
 
-                                MasterItem = DatabaseCache.CacheList.Where(Function(item) item.TableName = DatabaseTable.TableName AndAlso item.UseMasterDatabase = False).FirstOrDefault
+                                MasterItem = DatabaseCache.CacheList.Where(Function(item) item.TableName = DatabaseTable.TableName AndAlso item.UseMasterDatabase = True).FirstOrDefault
 
                                 If MasterItem IsNot Nothing Then
                                     MasterItem.LastSync = "01-Jan-2000"
