@@ -294,6 +294,9 @@ Partial Public Class DatabaseManagerViewModel
                         Dim DeleteResult As ServerReplyContext = Await SyncDatabaseDeleteAsync(DeleteItem.TableName, DeleteItem.RecordID, DeleteItem.UseMasterDatabase)
                         If Not DeleteResult.Success Then
                             Await XperiosViewModel.LogErrorAsync(DeleteResult.ErrorContext)
+                            ' A table that is not held locally holds no row to delete.
+                            If DeleteResult.ErrorContext.Message.Contains("no such table") Then Continue For
+                            ServerReply.SetError("Sync - Delete Section", DeleteResult)
                             Exit For
                         End If
 
@@ -305,8 +308,9 @@ Partial Public Class DatabaseManagerViewModel
                 Next
 
                 ' The stored time moves to the server's value only while ServerReply is still
-                ' successful. An exception in the delete loop keeps the old time, so the next
-                ' run asks for changes from the same point.
+                ' successful. A failed delete (other than one for a table not held locally) or an
+                ' exception in the delete loop keeps the old time, so the next run asks for
+                ' changes from the same point.
                 If ServerReply.Success Then LastSyncDateTime = DatabaseCache.LastSyncDateTime
 
                 XperiosViewModel.ConsoleViewModel.ShowMenuItems = True
