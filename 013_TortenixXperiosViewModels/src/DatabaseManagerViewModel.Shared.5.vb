@@ -76,7 +76,7 @@ Partial Public Class DatabaseManagerViewModel
             Dim lEndTime As DateTime = DateTime.Now.AddSeconds(30)
 
             ' Waits 30 seconds in 5-second slices, so an abort is seen within about 5 seconds.
-            ' Thread.Sleep blocks the calling thread instead of yielding.
+            ' Task.Delay yields the calling thread instead of blocking it.
             While DateTime.Now < lEndTime
 
                 ' Exit Do leaves the outer loop, not just this wait.
@@ -84,7 +84,7 @@ Partial Public Class DatabaseManagerViewModel
 
                 Try
 
-                    System.Threading.Thread.Sleep(5000)
+                    Await Task.Delay(5000)
 
                 Catch ex As System.Threading.ThreadInterruptedException
 
