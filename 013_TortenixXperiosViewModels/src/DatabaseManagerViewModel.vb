@@ -209,10 +209,10 @@ Partial Public Class DatabaseManagerViewModel
         Set(value As Boolean)
             ' The assigned value is ignored. Any write, True or False, selects the local data
             ' manager.
-            RaisePropertyChanged("LocalDirect")
             ' Unlike Staging and Production, this setter does not change APIConnectorInstance,
             ' which keeps its current value.
             ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.LocalDataMgr
+            RaisePropertyChanged("LocalDirect")
             RaisePropertyChanged("Production")
             RaisePropertyChanged("Staging")
         End Set
@@ -222,11 +222,11 @@ Partial Public Class DatabaseManagerViewModel
             Return ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.StagingDataMgr
         End Get
         Set(value As Boolean)
-            RaisePropertyChanged("Staging")
             ' The value written is ignored here too. Both the data manager and the API connector
             ' are switched to staging.
             ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.StagingDataMgr
             ProxyHelper.APIConnectorInstance = DataMgrInstanceEnum.StagingDataMgr
+            RaisePropertyChanged("Staging")
             RaisePropertyChanged("Production")
             RaisePropertyChanged("LocalDirect")
         End Set
@@ -236,11 +236,11 @@ Partial Public Class DatabaseManagerViewModel
             Return ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.ProductionDataMgr
         End Get
         Set(value As Boolean)
-            RaisePropertyChanged("Production")
             ' The value written is ignored. Both the data manager and the API connector are
             ' switched to production.
             ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.ProductionDataMgr
             ProxyHelper.APIConnectorInstance = DataMgrInstanceEnum.ProductionDataMgr
+            RaisePropertyChanged("Production")
             RaisePropertyChanged("Staging")
             RaisePropertyChanged("LocalDirect")
         End Set
