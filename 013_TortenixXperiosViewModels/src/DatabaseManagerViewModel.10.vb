@@ -139,9 +139,9 @@ Partial Public Class DatabaseManagerViewModel
             End If
         Catch ex As Exception
             ' Any exception from the invoke becomes a failed reply, so the caller's Success
-            ' check handles it, and the message records only the table and offset.
+            ' check handles it; the reply keeps the exception, with the table and offset.
             SyncBeaChan = New ServerLKModelListReplyContext(Of BaseModel)
-            SyncBeaChan.SetError("Process Sync Takes", "Get Items on " & CacheListItem.TableName & " from " & Offset)
+            SyncBeaChan.SetError("Process Sync Takes", ex, "ProcessSyncTakesAsync", "Get Items on " & CacheListItem.TableName & " from " & Offset)
         End Try
 
         Return SyncBeaChan
