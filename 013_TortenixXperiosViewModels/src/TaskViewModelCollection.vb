@@ -14,6 +14,11 @@ Partial Public MustInherit Class TaskViewModelCollection
     ''' </summary>
     Private DoGetList As Boolean = False
 
+    ''' <summary>
+    ''' Counts polling loop starts; a loop ends once a newer loop has been started.
+    ''' </summary>
+    Private GetListGeneration As Integer = 0
+
     Public MustOverride ReadOnly Property TaskType() As String
 
     Public MustOverride ReadOnly Property TaskTypeDescription() As String
@@ -113,22 +118,25 @@ Partial Public MustInherit Class TaskViewModelCollection
         ' loops.
         If Not DoGetList Then
             DoGetList = True
+            GetListGeneration += 1
+            Dim Generation As Integer = GetListGeneration
             Task.Run(Async Function()
-                         Await StartTaskGetListAsync()
+                         Await StartTaskGetListAsync(Generation)
                      End Function)
         End If
     End Sub
 
-    Private Async Function StartTaskGetListAsync() As Task
+    Private Async Function StartTaskGetListAsync(Generation As Integer) As Task
         ' The first fetch runs at once. Each later fetch starts 30000 ms after the previous one
         ' finishes, so fetch time adds to the interval.
-        Do While DoGetList
+        Do While DoGetList AndAlso Generation = GetListGeneration
             Await GetListAsync()
             Await Task.Delay(30000)
         Loop
 
-        ' Runs once after the loop exits, whether StopTaskGetList or a failed fetch ended it.
-        ClearTaskCollection()
+        ' Runs once after the loop exits, whether StopTaskGetList or a failed fetch ended it,
+        ' unless a newer loop has started.
+        If Generation = GetListGeneration Then ClearTaskCollection()
     End Function
 
     Public Async Function GetListAsync() As Task
