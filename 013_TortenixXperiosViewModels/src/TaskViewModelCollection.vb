@@ -130,7 +130,13 @@ Partial Public MustInherit Class TaskViewModelCollection
         ' The first fetch runs at once. Each later fetch starts 30000 ms after the previous one
         ' finishes, so fetch time adds to the interval.
         Do While DoGetList AndAlso Generation = GetListGeneration
-            Await GetListAsync()
+            Try
+                Await GetListAsync()
+            Catch
+                ' A fetch that throws ends this loop, so a later StartTaskGetList starts again.
+                If Generation = GetListGeneration Then DoGetList = False
+                Throw
+            End Try
             Await Task.Delay(30000)
         Loop
 
