@@ -87,11 +87,9 @@ Partial Public Class XperiosViewModel
             Dim CurrentDate = Date.Now
             If CurrentDate.Month >= CurrentConfiguration.StartAcademicYearMonth Then
                 Dim yt = New Date(Date.Now.Year + 1, CurrentConfiguration.StartAcademicYearMonth, 1)
-                yt = yt.AddMonths(1)
                 Return yt.AddDays(-1)
             Else
                 Dim yt = New Date(Date.Now.Year, CurrentConfiguration.StartAcademicYearMonth, 1)
-                yt = yt.AddMonths(1)
                 Return yt.AddDays(-1)
             End If
         End Get
