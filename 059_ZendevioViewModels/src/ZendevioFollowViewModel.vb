@@ -210,7 +210,6 @@ Public Class ZendevioFollowViewModel
             Dim OriginalPropertyValue As Boolean = FollowingZendevioID.HasValue
             Select Case value
                 Case True
-                    FollowingZendevioID = Nothing
                 Case False
                     FollowingZendevioID = Nothing
             End Select
