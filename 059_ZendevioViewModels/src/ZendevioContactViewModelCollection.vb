@@ -1444,6 +1444,7 @@ Public Class ZendevioContactViewModelCollection
          Using contactproxy As New ZendevioContactProxy(UseMaster)
             replyContext = Await contactproxy.UpdateZendevioContactListAsync(itemlist)
          End Using
+         If Not replyContext.Success Then Return replyContext
 
       End If
 
