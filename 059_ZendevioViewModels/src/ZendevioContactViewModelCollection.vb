@@ -1108,16 +1108,17 @@ Public Class ZendevioContactViewModelCollection
    End Function
 
    Private Async Function UpdateSigninsAsync() As Task
+      Dim SelectedViewModel As ZendevioContactViewModel = CurrentListViewModel
       Dim prox As New Zendevio.DataProxy.ZendevioADProxy
-      Dim replyContext As ServerReplyContext = Await prox.UpdateUserSignInAsync(CurrentListViewModel.ZendevioID, CurrentListViewModel.NewSignInEmail)
+      Dim replyContext As ServerReplyContext = Await prox.UpdateUserSignInAsync(SelectedViewModel.ZendevioID, SelectedViewModel.NewSignInEmail)
       If replyContext.Success = False Then
          DisplayErrorMessage("Update Zendevio Signin", replyContext.ErrorContext.Message)
       Else
          DisplayMode = DisplayModeEnum.ViewRecord
          'Get the new users details using the new signin
-         Dim replyContext2 As ServerModelReplyContext(Of ZendevioContactModel) = Await prox.GetUserByIDAsync(CurrentListViewModel.ZendevioID, ZendevioContactReadEnum.All)
+         Dim replyContext2 As ServerModelReplyContext(Of ZendevioContactModel) = Await prox.GetUserByIDAsync(SelectedViewModel.ZendevioID, ZendevioContactReadEnum.All)
          If replyContext2.Success = True Then
-            CurrentListViewModel.ItemModel = replyContext2.Model
+            SelectedViewModel.ItemModel = replyContext2.Model
             ' An empty property name tells bindings that every property has changed, which
             ' refreshes all fields after the model swap.
             RaisePropertyChanged("")
@@ -1180,15 +1181,16 @@ Public Class ZendevioContactViewModelCollection
    End Function
 
    Private Async Function DisableAsync() As Task
+      Dim SelectedViewModel As ZendevioContactViewModel = CurrentListViewModel
       If Await QuestionAsync("Disable User", "Do you really want to Disable this user?") Then
-         Dim ReplyContext As ServerReplyContext = Await ZendevioADProxy.DisableUserAsync(CurrentListViewModel.ZendevioID)
+         Dim ReplyContext As ServerReplyContext = Await ZendevioADProxy.DisableUserAsync(SelectedViewModel.ZendevioID)
          If ReplyContext.Success = False Then
             DisplayErrorMessage("Disable User", ReplyContext.ErrorContext.Message)
          Else
             ' The local flag is updated only after the server succeeds. Clearing Modified keeps
             ' that local change from being treated as an unsaved edit.
-            CurrentListViewModel.AccountEnabled = False
-            CurrentListViewModel.Modified = False
+            SelectedViewModel.AccountEnabled = False
+            SelectedViewModel.Modified = False
             ' DisplayMode does not change here, so the setter's notifications do not fire. These
             ' two must be raised by hand.
             RaisePropertyChanged("ShowDisableIcon")
@@ -1200,13 +1202,14 @@ Public Class ZendevioContactViewModelCollection
    End Function
 
    Private Async Function EnableAsync() As Task
+      Dim SelectedViewModel As ZendevioContactViewModel = CurrentListViewModel
       If Await QuestionAsync("Enable User", "Do you really want to Enable this user?") Then
-         Dim ReplyContext As ServerReplyContext = Await ZendevioADProxy.EnableUserAsync(CurrentListViewModel.ZendevioID)
+         Dim ReplyContext As ServerReplyContext = Await ZendevioADProxy.EnableUserAsync(SelectedViewModel.ZendevioID)
          If ReplyContext.Success = False Then
             DisplayErrorMessage("Enable User", ReplyContext.ErrorContext.Message)
          Else
-            CurrentListViewModel.AccountEnabled = True
-            CurrentListViewModel.Modified = False
+            SelectedViewModel.AccountEnabled = True
+            SelectedViewModel.Modified = False
             RaisePropertyChanged("ShowDisableIcon")
             RaisePropertyChanged("ShowEnableIcon")
          End If
