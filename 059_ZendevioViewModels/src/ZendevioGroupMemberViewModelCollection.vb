@@ -68,6 +68,9 @@ Public Class ZendevioGroupMemberViewModelCollection
         Dim AllItemsToAdd = VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)).Select(Function(ZendevioGroupMemberViewModel) ZendevioGroupMemberViewModel.ItemModel).ToList
         If AllItemsToAdd.Count > 0 Then
             ReturnValue = Await ZendevioGroupMemberProxy.UpdateZendevioGroupMemberListAsync(AllItemsToAdd)
+            If Not ReturnValue.Success Then
+                Return ReturnValue
+            End If
 
             ' Each follow-up result overwrites ReturnValue, so after a successful run the
             ' value returned is the last step's reply, not the save reply. The first failure
