@@ -558,7 +558,7 @@ Public Class SpreadsheetImportViewModel
                     Return False
                 End If
             Catch ex As Exception
-                LogIssue(count, 0, "", $"Can't Read Row {Item.RowNo} {ex.Message}")
+                LogIssue(count + 4, 0, "", $"Can't Read Row {Item.RowNo} {ex.Message}")
             End Try
         Next
 
