@@ -281,8 +281,12 @@ Partial Public Class ucSaveDefinitionAs
                 Dim AppLocation As String = System.IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location).ToLower
                 ' The folder is cut at the last "\tortenix.framework". For example,
                 ' "c:\src\tortenix.framework\bin" becomes "c:\src\Tortenix.Framework". If the path
-                ' has no such folder, LastIndexOf gives -1 and Mid throws.
-                Dim FrameworkLocation As String = Mid(AppLocation, 1, AppLocation.LastIndexOf("\tortenix.framework")) & "\Tortenix.Framework"
+                ' has no such folder, the dialog starts in the application folder.
+                Dim FrameworkIndex As Integer = AppLocation.LastIndexOf("\tortenix.framework")
+                Dim FrameworkLocation As String = AppLocation
+                If FrameworkIndex >= 0 Then
+                    FrameworkLocation = Mid(AppLocation, 1, FrameworkIndex) & "\Tortenix.Framework"
+                End If
                 objOpenFileDlg.InitialDirectory = FrameworkLocation
                 objOpenFileDlg.FileName = Me.DefinitionName & ".rptx"
             Else
