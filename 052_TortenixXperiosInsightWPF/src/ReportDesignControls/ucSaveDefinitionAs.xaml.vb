@@ -367,9 +367,8 @@ Partial Public Class ucSaveDefinitionAs
                     Case ViewModels.IInsightDocumentViewModel.TortenixDocumentTypeEnum.Label
                         ' Mid from Len-4 takes the last five characters. For example, "Sales.lblx"
                         ' has length 10, and Mid from position 6 gives ".lblx". A name of four
-                        ' characters or fewer makes the start zero or less, which Mid rejects; the
-                        ' Catch below reports it.
-                        If Mid(Me.DefinitionName.ToLower, Len(Me.DefinitionName) - 4) = ".lblx" Then
+                        ' characters or fewer cannot hold the extension and gets it added.
+                        If Len(Me.DefinitionName) > 4 AndAlso Mid(Me.DefinitionName.ToLower, Len(Me.DefinitionName) - 4) = ".lblx" Then
                             strNewFileName = strNewFileName & Me.DefinitionName
                         Else
                             strNewFileName = strNewFileName & Me.DefinitionName & ".lblx"
