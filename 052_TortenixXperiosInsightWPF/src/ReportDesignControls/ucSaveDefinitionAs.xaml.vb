@@ -391,13 +391,13 @@ Partial Public Class ucSaveDefinitionAs
                                 strNewFileName = strNewFileName & Me.DefinitionName & ".tplx"
                             End If
                         ElseIf vmInsightDocument.Design.ReportLayoutType = Tortenix.Core.ViewModels.ReportLayoutTypeEnum.Listing Then
-                            If Mid(Me.DefinitionName.ToLower, Len(Me.txtDefinitionName.Text) - 4) = ".rptx" Then
+                            If Len(Me.txtDefinitionName.Text) > 4 AndAlso Mid(Me.DefinitionName.ToLower, Len(Me.txtDefinitionName.Text) - 4) = ".rptx" Then
                                 strNewFileName = strNewFileName & Me.DefinitionName
                             Else
                                 strNewFileName = strNewFileName & Me.DefinitionName & ".rptx"
                             End If
                         Else
-                            If Mid(Me.txtDefinitionName.Text.ToLower, Len(Me.DefinitionName) - 4) = ".ltrx" Then
+                            If Len(Me.DefinitionName) > 4 AndAlso Mid(Me.txtDefinitionName.Text.ToLower, Len(Me.DefinitionName) - 4) = ".ltrx" Then
                                 strNewFileName = strNewFileName & Me.DefinitionName
                             Else
                                 strNewFileName = strNewFileName & Me.DefinitionName & ".ltrx"
