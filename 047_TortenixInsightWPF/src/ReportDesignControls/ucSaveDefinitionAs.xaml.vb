@@ -299,9 +299,12 @@ Public Class ucSaveDefinitionAs
                 asbCurrent = System.Reflection.Assembly.GetExecutingAssembly()
                 ' Lowercased so the search for "\tortenix.framework" ignores case. For example
                 ' "c:\src\tortenix.framework\bin" gives "c:\src\Tortenix.Framework". If the text
-                ' is absent, LastIndexOf returns -1 and Mid throws on the negative length.
+                ' is absent, the dialog starts in the assembly's folder.
                 Dim dirInsight As String = Path.GetDirectoryName(asbCurrent.Location).ToLower
-                Dim dirFramework As String = Mid(dirInsight, 1, dirInsight.LastIndexOf("\tortenix.framework")) & "\Tortenix.Framework"
+                Dim dirFramework As String = dirInsight
+                If dirInsight.LastIndexOf("\tortenix.framework") >= 0 Then
+                    dirFramework = Mid(dirInsight, 1, dirInsight.LastIndexOf("\tortenix.framework")) & "\Tortenix.Framework"
+                End If
                 fd.InitialDirectory = dirFramework
                 fd.FileName = DefinitionName & ".rptx"
             Else
