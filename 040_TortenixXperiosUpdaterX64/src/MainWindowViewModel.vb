@@ -83,6 +83,7 @@ Public Class MainWindowViewModel
             LogFileWriter = New StreamWriter(LogFileName)
             LogFileWriter.WriteLine(Now.ToString & " - " & "Starting (.Net Updater)")
         Catch ex As Exception
+            If LogFileWriter Is Nothing Then LogFileWriter = StreamWriter.Null
         End Try
 
         Task.Run(
