@@ -390,7 +390,7 @@ Public Class MainWindowViewModel
                         If fiOld.Exists Then fiOld.MoveTo(ExecutingFolder & "\" & fiUpdate.Name & ".old")
                         fiUpdate.CopyTo(ExecutingFolder & "\" & fiUpdate.Name, True)
                     Catch ex As Exception
-
+                        MessageBox.Show(ex.Message & " - " & ExecutingFolder & "\" & fiUpdate.Name, "Update Installation copy " & Reflection.Assembly.GetExecutingAssembly().FullName)
                     End Try
 
                 End If
