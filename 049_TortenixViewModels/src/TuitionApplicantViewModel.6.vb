@@ -761,7 +761,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             If Tortenix.Core.ViewModels.Bootstrapper.isDesignMode Then Return False
 
-            Return PupilID_PupilLK?.BlockAllCommunication
+            Return If(PupilID_PupilLK?.BlockAllCommunication, False)
         End Get
     End Property
 
@@ -799,9 +799,8 @@ Partial Public Class TuitionApplicantViewModel
             If Tortenix.Core.ViewModels.Bootstrapper.isDesignMode Then Return False
 
             ' This is a tblPupil column, like DOB and Gender. The ?. operator gives Nothing when
-            ' no record is cached, and that Nothing is converted to this property's non-nullable
-            ' Boolean.
-            Return PupilID_PupilLK?.Archive
+            ' no record is cached; the property then returns False.
+            Return If(PupilID_PupilLK?.Archive, False)
         End Get
     End Property
 
