@@ -8,7 +8,8 @@ Imports Xunit
 ' V5's record card for an area (049), on 043's record-card base: a model loaded into the card and
 ' its description changed there; the configuration card's email template tick box; and V5's menu
 ' (049's Menu.xml), which names the record cards. Also rows of V5's lists as the program runs them
-' (not as the designer shows them): a diary entry's end set, and an exam application's fields read.
+' (not as the designer shows them): a diary entry's end set, an exam application's fields read, and a
+' teacher card's line manager fields read.
 ' The menu is MenuManager's shared state, which the Xperios console's tests also load.
 <Collection("LocalDatabase")>
 Public Class V5RecordCardTests
@@ -87,6 +88,24 @@ Public Class V5RecordCardTests
 
                   Assert.Equal(0D, Application.DiscountCodeID_DiscountCodeValue)
                   Assert.Equal(0D, Application.ExamSession_Cost)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ATeacherWhoseLineManagerIsNotInTheListReadsNoManagersDetails()
+        AtRun(Sub()
+                  Dim Manager As New LKTeacherModel With {.TeacherID = Guid.NewGuid, .VisionModerator = True, .VisionAdministrator = True, .QualifiedTeacher = True, .ContractBasis = 1}
+                  Dim Card As New TeacherViewModel With {.ItemModel = New TeacherModel With {.LineManager = Manager.TeacherID}}
+                  Card.TeacherLK = New List(Of LKTeacherViewModel) From {New LKTeacherViewModel With {.LKTeacherModel = Manager}}
+                  Assert.True(Card.LineManager_VisionModerator)
+
+                  ' Another manager picked whose row the card's list does not hold.
+                  Card.LineManager = Guid.NewGuid
+
+                  Assert.False(Card.LineManager_VisionModerator)
+                  Assert.False(Card.LineManager_VisionAdministrator)
+                  Assert.False(Card.LineManager_QualifiedTeacher)
+                  Assert.Equal(0, Card.LineManager_ContractBasis)
               End Sub)
     End Sub
 
