@@ -8,8 +8,8 @@ Imports Xunit
 ' V5's record card for an area (049), on 043's record-card base: a model loaded into the card and
 ' its description changed there; the configuration card's email template tick box; and V5's menu
 ' (049's Menu.xml), which names the record cards. Also rows of V5's lists as the program runs them
-' (not as the designer shows them): a diary entry's end set, an exam application's fields read, and a
-' teacher card's line manager fields read.
+' (not as the designer shows them): a diary entry's end set, an exam application's fields read, a
+' teacher card's line manager fields read, and a form item's type picked again in the form designer.
 ' The menu is MenuManager's shared state, which the Xperios console's tests also load.
 <Collection("LocalDatabase")>
 Public Class V5RecordCardTests
@@ -106,6 +106,22 @@ Public Class V5RecordCardTests
                   Assert.False(Card.LineManager_VisionAdministrator)
                   Assert.False(Card.LineManager_QualifiedTeacher)
                   Assert.Equal(0, Card.LineManager_ContractBasis)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AFormItemOfTypeDateOrCheckBoxAndTextKeepsItsTypeWhenPickedAgain()
+        AtRun(Sub()
+                  Dim Items As New TortenixFormItemViewModelCollection
+                  Items.LoadDependantList({5, 8}.Select(Function(t) New Tortenix.Xperios.Models.TortenixFormItemModel With {.TortenixFormItemType = CByte(t)}).ToList())
+                  For Each Item In Items.vmList
+                      Dim Stored = Item.ItemModel.TortenixFormItemType
+                      Assert.Contains(Item.SelectedTortenixFormItemType, Item.TortenixFormItemTypeList)
+
+                      Item.SelectedTortenixFormItemType = Item.SelectedTortenixFormItemType
+
+                      Assert.Equal(Stored, Item.ItemModel.TortenixFormItemType)
+                  Next
               End Sub)
     End Sub
 
