@@ -49,8 +49,10 @@ Public Class SyncAndAttachmentTests
     Public Async Function SyncOfBankHolidaysReloadsTheConsolesHolidayList() As Task
         Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim Closure As New BankHolidayModel With {.BankHoliday = Guid.NewGuid, .HolidayDate = XperiosViewModel.AcademicYearStart.AddDays(45)}
+        ' The list keeps this academic year's, which ends the day before the next one starts.
+        Dim NextYears As New BankHolidayModel With {.BankHoliday = Guid.NewGuid, .HolidayDate = XperiosViewModel.AcademicYearStart.AddYears(1)}
         Using Proxy As New BankHolidayProxy
-            Dim Saved = Await Proxy.UpdateBankHolidayModelListAsync(New List(Of BankHolidayModel) From {Closure})
+            Dim Saved = Await Proxy.UpdateBankHolidayModelListAsync(New List(Of BankHolidayModel) From {Closure, NextYears})
             Assert.True(Saved.Success, Saved.ErrorContext?.Message)
         End Using
         Dim Stale As New BankHolidayModel With {.BankHoliday = Guid.NewGuid, .HolidayDate = New Date(2001, 1, 1)}
@@ -62,6 +64,7 @@ Public Class SyncAndAttachmentTests
         Dim Holidays = XperiosViewModel.BankHolidayModelList
         Assert.DoesNotContain(Stale, Holidays)
         Assert.Contains(Holidays, Function(h) h.BankHoliday = Closure.BankHoliday AndAlso h.HolidayDate = Closure.HolidayDate)
+        Assert.DoesNotContain(Holidays, Function(h) h.BankHoliday = NextYears.BankHoliday)
         ' The English holidays of the academic years 2021 to 2025 come with them: Christmas 2021
         ' falls on a Saturday and is kept on Monday 27 December, Boxing Day on Tuesday 28.
         Assert.Contains(Holidays, Function(h) h.HolidayDate = New Date(2021, 12, 27))
