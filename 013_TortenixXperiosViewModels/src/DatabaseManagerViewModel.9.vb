@@ -76,7 +76,7 @@ Partial Public Class DatabaseManagerViewModel
                         DisplayMessage("Reset data cache", $"Process cannot be started at this time due to the following issue - {ResultCache.ErrorContext.Message}")
                         LocalDatabase.SyncInProgress = False
                         XperiosViewModel.ConsoleViewModel.CurrentProcess = XperiosLanguage.GetLanguageString("Uptodate_Label", "All data is NOT up to date")
-                        Return New ServerReplyContext
+                        Return ResultCache.ToServerReplyContext
                     End If
 
                     ' On True, the sync time is read back from the reset database and the
@@ -84,7 +84,8 @@ Partial Public Class DatabaseManagerViewModel
                     If ResultCache.ReplyObject = True Then
                         Dim TmpDateServerReply As ServerObjectReplyContext(Of DateTime) = LocalDatabase.GetLastSyncDateTime
                         If Not TmpDateServerReply.Success Then
-                            Return TmpDateServerReply.ToServerReplyContext
+                            ServerReply = TmpDateServerReply.ToServerReplyContext
+                            GoTo FinishProcess
                         End If
                         LastSyncDateTime = TmpDateServerReply.ReplyObject
                         Dim Response As ServerObjectReplyContext(Of DatabaseCacheModel) = Await CacheProxy.GetCacheChangedListAsync(LastSyncDateTime, XperiosViewModel.CurrentCustomerModel.CustomerNo <> 100001)
@@ -185,7 +186,7 @@ Partial Public Class DatabaseManagerViewModel
                                     GoTo FinishProcess
                                 End If
 
-                                MasterItem = DatabaseCache.CacheList.Where(Function(item) item.TableName = DatabaseTable.TableName AndAlso item.UseMasterDatabase = False).FirstOrDefault
+                                MasterItem = DatabaseCache.CacheList.Where(Function(item) item.TableName = DatabaseTable.TableName AndAlso item.UseMasterDatabase = True).FirstOrDefault
 
                                 If MasterItem IsNot Nothing Then
                                     MasterItem.LastSync = "01-Jan-2000"
@@ -293,6 +294,9 @@ Partial Public Class DatabaseManagerViewModel
                         Dim DeleteResult As ServerReplyContext = Await SyncDatabaseDeleteAsync(DeleteItem.TableName, DeleteItem.RecordID, DeleteItem.UseMasterDatabase)
                         If Not DeleteResult.Success Then
                             Await XperiosViewModel.LogErrorAsync(DeleteResult.ErrorContext)
+                            ' A table that is not held locally holds no row to delete.
+                            If DeleteResult.ErrorContext.Message.Contains("no such table") Then Continue For
+                            ServerReply.SetError("Sync - Delete Section", DeleteResult)
                             Exit For
                         End If
 
@@ -304,8 +308,9 @@ Partial Public Class DatabaseManagerViewModel
                 Next
 
                 ' The stored time moves to the server's value only while ServerReply is still
-                ' successful. An exception in the delete loop keeps the old time, so the next
-                ' run asks for changes from the same point.
+                ' successful. A failed delete (other than one for a table not held locally) or an
+                ' exception in the delete loop keeps the old time, so the next run asks for
+                ' changes from the same point.
                 If ServerReply.Success Then LastSyncDateTime = DatabaseCache.LastSyncDateTime
 
                 XperiosViewModel.ConsoleViewModel.ShowMenuItems = True

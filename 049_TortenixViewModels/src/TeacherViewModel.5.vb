@@ -26,6 +26,7 @@ Partial Public Class TeacherViewModel
           ' The cached entry is reused only while its ID still equals Faculty. Any change made
           ' to Faculty directly forces a fresh scan instead of returning the earlier faculty.
           If m_Faculty_FacultyLK Is Nothing OrElse m_Faculty_FacultyLK.ID <> Me.Faculty Then
+            m_Faculty_FacultyLK = Nothing
             ' This is a linear scan that stops at the first matching ID, so if IDs repeat in the
             ' list the earliest entry wins.
             For Each obj As LKFacultyViewModel In Me.FacultyLK
@@ -135,7 +136,7 @@ Partial Public Class TeacherViewModel
         ' With no resolved faculty the null-conditional yields Nothing, which converts to False
         ' for this Boolean property. A missing faculty therefore reads the same as one that is
         ' not archived.
-        Return Faculty_FacultyLK?.Archive
+        Return If(Faculty_FacultyLK?.Archive, False)
       End If
     End Get
   End Property
@@ -178,6 +179,7 @@ Partial Public Class TeacherViewModel
           Return Nothing
         Else
           If m_TeacherContract_TeacherContractLK Is Nothing OrElse m_TeacherContract_TeacherContractLK.ID <> Me.TeacherContract Then
+            m_TeacherContract_TeacherContractLK = Nothing
             For Each obj As LKTeacherContractViewModel In Me.TeacherContractLK
               If obj.ID = Me.TeacherContract Then
                 m_TeacherContract_TeacherContractLK = obj
@@ -269,7 +271,7 @@ Partial Public Class TeacherViewModel
       Else
         ' With no resolved contract this converts Nothing to False, the same as a contract that
         ' is not archived.
-        Return TeacherContract_TeacherContractLK?.Archive
+        Return If(TeacherContract_TeacherContractLK?.Archive, False)
       End If
     End Get
   End Property
@@ -310,6 +312,7 @@ Partial Public Class TeacherViewModel
           Return Nothing
         Else
           If m_LineManager_TeacherLK Is Nothing OrElse m_LineManager_TeacherLK.ID <> Me.LineManager Then
+            m_LineManager_TeacherLK = Nothing
             For Each obj As LKTeacherViewModel In Me.TeacherLK
               If obj.ID = Me.LineManager Then
                 m_LineManager_TeacherLK = obj
@@ -565,7 +568,7 @@ Partial Public Class TeacherViewModel
       Else
         ' With no resolved line manager this yields Nothing, which converts to 0 for the Integer
         ' return. No manager therefore reads the same as contract basis 0.
-        Return LineManager_TeacherLK?.ContractBasis
+        Return If(LineManager_TeacherLK?.ContractBasis, 0)
       End If
     End Get
   End Property
@@ -635,7 +638,7 @@ Partial Public Class TeacherViewModel
       Else
         ' With no resolved manager this converts Nothing to False, the same as an unqualified
         ' manager.
-        Return LineManager_TeacherLK?.QualifiedTeacher
+        Return If(LineManager_TeacherLK?.QualifiedTeacher, False)
       End If
     End Get
   End Property

@@ -85,6 +85,7 @@ Partial Public Class VisionAssignmentViewModel
             ' for again only when the field is empty or the ID has changed, so a direct change to
             ' VisionPeriod is picked up on the next read.
             If Me.m_VisionPeriod_VisionPeriodLK Is Nothing OrElse Me.m_VisionPeriod_VisionPeriodLK.ID <> Me.VisionPeriod Then
+                Me.m_VisionPeriod_VisionPeriodLK = Nothing
                 If Me.ParentCollection IsNot Nothing Then
                     ' This is a linear search, and the first entry with a matching ID wins.
                     For Each x As LKVisionPeriodViewModel In Me.ParentCollection.VisionPeriodLK
@@ -469,6 +470,7 @@ Partial Public Class VisionAssignmentViewModel
             ' The record is searched for again only when the cache is empty or its ID no longer
             ' equals VisionWorkflow.
             If Me.m_VisionWorkflow_VisionWorkflowLK Is Nothing OrElse Me.m_VisionWorkflow_VisionWorkflowLK.ID <> Me.VisionWorkflow Then
+                Me.m_VisionWorkflow_VisionWorkflowLK = Nothing
                 If Me.ParentCollection IsNot Nothing Then
                     For Each x As LKVisionWorkflowViewModel In Me.ParentCollection.VisionWorkflowLK
                         If x.ID = Me.VisionWorkflow Then
@@ -634,10 +636,13 @@ Partial Public Class VisionAssignmentViewModel
     Public Property TeacherID_TeacherLK As LKTeacherViewModel
         Get
             ' This resolves the same way as the period lookup, keyed on TeacherID. A collection
-            ' owned by a TeacherViewModel card supplies that card's record directly.
+            ' owned by a TeacherViewModel card supplies that card's record directly when its ID
+            ' equals TeacherID.
             If Me.ParentCollection IsNot Nothing AndAlso
                Me.ParentCollection.ParentRecordCardViewModel IsNot Nothing AndAlso
-               Me.ParentCollection.ParentRecordCardViewModel.GetType Is GetType(TeacherViewModel) Then
+               Me.ParentCollection.ParentRecordCardViewModel.GetType Is GetType(TeacherViewModel) AndAlso
+               CType(Me.ParentCollection.ParentRecordCardViewModel, TeacherViewModel).LKTeacherViewModel IsNot Nothing AndAlso
+               CType(Me.ParentCollection.ParentRecordCardViewModel, TeacherViewModel).LKTeacherViewModel.ID = Me.TeacherID Then
                 Return CType(Me.ParentCollection.ParentRecordCardViewModel, TeacherViewModel).LKTeacherViewModel
             ElseIf Me.ParentCollection IsNot Nothing AndAlso Me.ParentCollection.TeacherLK Is Nothing Then
                 Return Nothing
@@ -647,6 +652,7 @@ Partial Public Class VisionAssignmentViewModel
             ' The record is searched for again only when the cache is empty or its ID no longer
             ' equals TeacherID.
             If Me.m_TeacherID_TeacherLK Is Nothing OrElse Me.m_TeacherID_TeacherLK.ID <> Me.TeacherID Then
+                Me.m_TeacherID_TeacherLK = Nothing
                 If Me.ParentCollection IsNot Nothing Then
                     For Each x As LKTeacherViewModel In Me.ParentCollection.TeacherLK
                         If x.ID = Me.TeacherID Then

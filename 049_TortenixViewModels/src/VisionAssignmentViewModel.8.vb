@@ -307,13 +307,15 @@ Partial Public Class VisionAssignmentViewModel
         Get
             If Moderator.HasValue Then
                 ' When the owning record card is exactly a TeacherViewModel, that teacher's
-                ' lookup row is returned as the moderator without comparing its ID to
-                ' Moderator. The cache is neither read nor written on this path. The type test
-                ' is an exact match, so a subclass of TeacherViewModel falls through to the
-                ' list search below.
+                ' lookup row is returned as the moderator when its ID equals Moderator. The
+                ' cache is neither read nor written on this path. The type test is an exact
+                ' match, so a subclass of TeacherViewModel falls through to the list search
+                ' below.
                 If (ParentCollection IsNot Nothing) AndAlso
                     (ParentCollection.ParentRecordCardViewModel IsNot Nothing) AndAlso
-                    (ParentCollection.ParentRecordCardViewModel.GetType Is GetType(TeacherViewModel)) Then
+                    (ParentCollection.ParentRecordCardViewModel.GetType Is GetType(TeacherViewModel)) AndAlso
+                    (DirectCast(ParentCollection.ParentRecordCardViewModel, TeacherViewModel).LKTeacherViewModel IsNot Nothing) AndAlso
+                    (DirectCast(ParentCollection.ParentRecordCardViewModel, TeacherViewModel).LKTeacherViewModel.ID = Moderator) Then
                     Return DirectCast(ParentCollection.ParentRecordCardViewModel, TeacherViewModel).LKTeacherViewModel
                 ElseIf (ParentCollection IsNot Nothing) AndAlso (ParentCollection.TeacherLK Is Nothing) Then
                     Return Nothing
@@ -323,10 +325,11 @@ Partial Public Class VisionAssignmentViewModel
                     ' The cached row is reused only while its ID still equals Moderator.
                     ' Changing Moderator forces a fresh scan on the next read.
                     If (m_Moderator_TeacherLK Is Nothing) OrElse (m_Moderator_TeacherLK.ID <> Moderator) Then
+                        m_Moderator_TeacherLK = Nothing
                         If ParentCollection IsNot Nothing Then
                             ' This is a linear scan, and the first row with a matching ID
                             ' wins. If the list holds duplicate IDs, the earliest one is used.
-                            ' When the cache was empty and no row matches, the getter returns
+                            ' When no row matches, the getter returns
                             ' Nothing.
                             For Each teacher As LKTeacherViewModel In ParentCollection.TeacherLK
                                 If teacher.ID = Moderator Then

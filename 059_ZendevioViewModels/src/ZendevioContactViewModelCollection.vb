@@ -607,7 +607,7 @@ Public Class ZendevioContactViewModelCollection
    Public ReadOnly Property WarningTest_Label As String
       Get
          Dim DefaultString As String = "Warning - You are currently working with a Test Database"
-         Return ZendevioLanguage.GetLanguageString("WarningTest_ToolTip", DefaultString)
+         Return ZendevioLanguage.GetLanguageString("WarningTest_Label", DefaultString)
       End Get
    End Property
 
@@ -937,11 +937,8 @@ Public Class ZendevioContactViewModelCollection
                AddAsync.Forget
             ElseIf DisplayMode = DisplayModeEnum.EditRecord Then
                UpdateContactAsync.Forget
-               ' UpdateContactAsync is not awaited, so these two lines run at once. The screen is
-               ' back in ViewRecord with Modified cleared while validation and the save are still
-               ' running.
-               Modified = False
-               DisplayMode = DisplayModeEnum.ViewRecord
+               ' UpdateContactAsync is not awaited. It puts the screen back in ViewRecord with
+               ' Modified cleared once validation and the save have succeeded.
             ElseIf DisplayMode = DisplayModeEnum.ResetPassword Then
                UpdatePasswordAsync.Forget
                Modified = False
@@ -990,18 +987,19 @@ Public Class ZendevioContactViewModelCollection
    ''' Thumbnail unchanged and shows no error.
    ''' </summary>
    Private Async Function GetThumbnailAsync() As Task
-      If CurrentListViewModel IsNot Nothing Then
-         CurrentListViewModel.NewThumbnail = False
+      Dim SelectedViewModel As ZendevioContactViewModel = CurrentListViewModel
+      If SelectedViewModel IsNot Nothing Then
+         SelectedViewModel.NewThumbnail = False
          If ZendevioADProxy IsNot Nothing Then
-            Dim ReplyContext As ServerObjectReplyContext(Of Byte()) = Await Task.Run(Async Function() Await ZendevioADProxy.GetUserThumbnailAsync(CurrentListViewModel.ZendevioID))
+            Dim ReplyContext As ServerObjectReplyContext(Of Byte()) = Await Task.Run(Async Function() Await ZendevioADProxy.GetUserThumbnailAsync(SelectedViewModel.ZendevioID))
             If ReplyContext.Success = True Then
                If ReplyContext.ReplyObject Is Nothing Then
-                  CurrentListViewModel.Thumbnail = Nothing
+                  SelectedViewModel.Thumbnail = Nothing
                Else
-                  CurrentListViewModel.Thumbnail = ReplyContext.ReplyObject
+                  SelectedViewModel.Thumbnail = ReplyContext.ReplyObject
                End If
                ' Clears Modified so loading the picture is not treated as an edit of the record.
-               CurrentListViewModel.Modified = False
+               SelectedViewModel.Modified = False
             End If
          End If
       End If
@@ -1060,6 +1058,8 @@ Public Class ZendevioContactViewModelCollection
       If Await ValidateUserAsync() Then
          Dim ReplyContext As ServerReplyContext = Await CurrentListViewModel.SaveDataAsync
          If ReplyContext.Success Then
+            Modified = False
+            DisplayMode = DisplayModeEnum.ViewRecord
             If ZendevioContactChangedAction IsNot Nothing Then
                ZendevioContactChangedAction.Invoke
             End If
@@ -1108,16 +1108,17 @@ Public Class ZendevioContactViewModelCollection
    End Function
 
    Private Async Function UpdateSigninsAsync() As Task
+      Dim SelectedViewModel As ZendevioContactViewModel = CurrentListViewModel
       Dim prox As New Zendevio.DataProxy.ZendevioADProxy
-      Dim replyContext As ServerReplyContext = Await prox.UpdateUserSignInAsync(CurrentListViewModel.ZendevioID, CurrentListViewModel.NewSignInEmail)
+      Dim replyContext As ServerReplyContext = Await prox.UpdateUserSignInAsync(SelectedViewModel.ZendevioID, SelectedViewModel.NewSignInEmail)
       If replyContext.Success = False Then
          DisplayErrorMessage("Update Zendevio Signin", replyContext.ErrorContext.Message)
       Else
          DisplayMode = DisplayModeEnum.ViewRecord
          'Get the new users details using the new signin
-         Dim replyContext2 As ServerModelReplyContext(Of ZendevioContactModel) = Await prox.GetUserByIDAsync(CurrentListViewModel.ZendevioID, ZendevioContactReadEnum.All)
+         Dim replyContext2 As ServerModelReplyContext(Of ZendevioContactModel) = Await prox.GetUserByIDAsync(SelectedViewModel.ZendevioID, ZendevioContactReadEnum.All)
          If replyContext2.Success = True Then
-            CurrentListViewModel.ItemModel = replyContext2.Model
+            SelectedViewModel.ItemModel = replyContext2.Model
             ' An empty property name tells bindings that every property has changed, which
             ' refreshes all fields after the model swap.
             RaisePropertyChanged("")
@@ -1180,15 +1181,16 @@ Public Class ZendevioContactViewModelCollection
    End Function
 
    Private Async Function DisableAsync() As Task
+      Dim SelectedViewModel As ZendevioContactViewModel = CurrentListViewModel
       If Await QuestionAsync("Disable User", "Do you really want to Disable this user?") Then
-         Dim ReplyContext As ServerReplyContext = Await ZendevioADProxy.DisableUserAsync(CurrentListViewModel.ZendevioID)
+         Dim ReplyContext As ServerReplyContext = Await ZendevioADProxy.DisableUserAsync(SelectedViewModel.ZendevioID)
          If ReplyContext.Success = False Then
             DisplayErrorMessage("Disable User", ReplyContext.ErrorContext.Message)
          Else
             ' The local flag is updated only after the server succeeds. Clearing Modified keeps
             ' that local change from being treated as an unsaved edit.
-            CurrentListViewModel.AccountEnabled = False
-            CurrentListViewModel.Modified = False
+            SelectedViewModel.AccountEnabled = False
+            SelectedViewModel.Modified = False
             ' DisplayMode does not change here, so the setter's notifications do not fire. These
             ' two must be raised by hand.
             RaisePropertyChanged("ShowDisableIcon")
@@ -1200,13 +1202,14 @@ Public Class ZendevioContactViewModelCollection
    End Function
 
    Private Async Function EnableAsync() As Task
+      Dim SelectedViewModel As ZendevioContactViewModel = CurrentListViewModel
       If Await QuestionAsync("Enable User", "Do you really want to Enable this user?") Then
-         Dim ReplyContext As ServerReplyContext = Await ZendevioADProxy.EnableUserAsync(CurrentListViewModel.ZendevioID)
+         Dim ReplyContext As ServerReplyContext = Await ZendevioADProxy.EnableUserAsync(SelectedViewModel.ZendevioID)
          If ReplyContext.Success = False Then
             DisplayErrorMessage("Enable User", ReplyContext.ErrorContext.Message)
          Else
-            CurrentListViewModel.AccountEnabled = True
-            CurrentListViewModel.Modified = False
+            SelectedViewModel.AccountEnabled = True
+            SelectedViewModel.Modified = False
             RaisePropertyChanged("ShowDisableIcon")
             RaisePropertyChanged("ShowEnableIcon")
          End If
@@ -1434,7 +1437,6 @@ Public Class ZendevioContactViewModelCollection
 
    Public Async Function UpdateListAsync(Optional ObjectStateAction As ObjectStateActionEnum = ObjectStateActionEnum.All) As Task(Of ServerReplyContext)
       Dim replyContext As New ServerReplyContext
-      Dim contactproxy As New ZendevioContactProxy(UseMaster)
       Dim itemlist As List(Of ZendevioContactModel) = (From obj As ZendevioContactViewModel In VmList Where obj.ItemModelBase IsNot Nothing AndAlso obj.ItemModelBase.IsUpdateRequired(ObjectStateAction) Select obj.ItemModel).ToList()
 
 
@@ -1442,7 +1444,10 @@ Public Class ZendevioContactViewModelCollection
       ' instance.
       If itemlist.Count > 0 Then
 
-         replyContext = Await contactproxy.UpdateZendevioContactListAsync(itemlist)
+         Using contactproxy As New ZendevioContactProxy(UseMaster)
+            replyContext = Await contactproxy.UpdateZendevioContactListAsync(itemlist)
+         End Using
+         If Not replyContext.Success Then Return replyContext
 
       End If
 

@@ -96,7 +96,6 @@ Public Class ZendevioFollowViewModel
             Dim OriginalPropertyValue As Boolean = FollowingZendevioGroup.HasValue
             Select Case value
                 Case True
-                    FollowingZendevioGroup = Nothing
                 Case False
                     FollowingZendevioGroup = Nothing
             End Select
@@ -211,7 +210,6 @@ Public Class ZendevioFollowViewModel
             Dim OriginalPropertyValue As Boolean = FollowingZendevioID.HasValue
             Select Case value
                 Case True
-                    FollowingZendevioID = Nothing
                 Case False
                     FollowingZendevioID = Nothing
             End Select

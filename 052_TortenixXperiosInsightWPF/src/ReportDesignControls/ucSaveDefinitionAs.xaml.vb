@@ -281,8 +281,12 @@ Partial Public Class ucSaveDefinitionAs
                 Dim AppLocation As String = System.IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location).ToLower
                 ' The folder is cut at the last "\tortenix.framework". For example,
                 ' "c:\src\tortenix.framework\bin" becomes "c:\src\Tortenix.Framework". If the path
-                ' has no such folder, LastIndexOf gives -1 and Mid throws.
-                Dim FrameworkLocation As String = Mid(AppLocation, 1, AppLocation.LastIndexOf("\tortenix.framework")) & "\Tortenix.Framework"
+                ' has no such folder, the dialog starts in the application folder.
+                Dim FrameworkIndex As Integer = AppLocation.LastIndexOf("\tortenix.framework")
+                Dim FrameworkLocation As String = AppLocation
+                If FrameworkIndex >= 0 Then
+                    FrameworkLocation = Mid(AppLocation, 1, FrameworkIndex) & "\Tortenix.Framework"
+                End If
                 objOpenFileDlg.InitialDirectory = FrameworkLocation
                 objOpenFileDlg.FileName = Me.DefinitionName & ".rptx"
             Else
@@ -363,9 +367,8 @@ Partial Public Class ucSaveDefinitionAs
                     Case ViewModels.IInsightDocumentViewModel.TortenixDocumentTypeEnum.Label
                         ' Mid from Len-4 takes the last five characters. For example, "Sales.lblx"
                         ' has length 10, and Mid from position 6 gives ".lblx". A name of four
-                        ' characters or fewer makes the start zero or less, which Mid rejects; the
-                        ' Catch below reports it.
-                        If Mid(Me.DefinitionName.ToLower, Len(Me.DefinitionName) - 4) = ".lblx" Then
+                        ' characters or fewer cannot hold the extension and gets it added.
+                        If Len(Me.DefinitionName) > 4 AndAlso Mid(Me.DefinitionName.ToLower, Len(Me.DefinitionName) - 4) = ".lblx" Then
                             strNewFileName = strNewFileName & Me.DefinitionName
                         Else
                             strNewFileName = strNewFileName & Me.DefinitionName & ".lblx"
@@ -388,13 +391,13 @@ Partial Public Class ucSaveDefinitionAs
                                 strNewFileName = strNewFileName & Me.DefinitionName & ".tplx"
                             End If
                         ElseIf vmInsightDocument.Design.ReportLayoutType = Tortenix.Core.ViewModels.ReportLayoutTypeEnum.Listing Then
-                            If Mid(Me.DefinitionName.ToLower, Len(Me.txtDefinitionName.Text) - 4) = ".rptx" Then
+                            If Len(Me.txtDefinitionName.Text) > 4 AndAlso Mid(Me.DefinitionName.ToLower, Len(Me.txtDefinitionName.Text) - 4) = ".rptx" Then
                                 strNewFileName = strNewFileName & Me.DefinitionName
                             Else
                                 strNewFileName = strNewFileName & Me.DefinitionName & ".rptx"
                             End If
                         Else
-                            If Mid(Me.txtDefinitionName.Text.ToLower, Len(Me.DefinitionName) - 4) = ".ltrx" Then
+                            If Len(Me.DefinitionName) > 4 AndAlso Mid(Me.txtDefinitionName.Text.ToLower, Len(Me.DefinitionName) - 4) = ".ltrx" Then
                                 strNewFileName = strNewFileName & Me.DefinitionName
                             Else
                                 strNewFileName = strNewFileName & Me.DefinitionName & ".ltrx"
