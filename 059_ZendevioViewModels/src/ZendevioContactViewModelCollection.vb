@@ -607,7 +607,7 @@ Public Class ZendevioContactViewModelCollection
    Public ReadOnly Property WarningTest_Label As String
       Get
          Dim DefaultString As String = "Warning - You are currently working with a Test Database"
-         Return ZendevioLanguage.GetLanguageString("WarningTest_Label", DefaultString)
+         Return ZendevioLanguage.GetLanguageString("WarningTest_ToolTip", DefaultString)
       End Get
    End Property
 
@@ -936,9 +936,15 @@ Public Class ZendevioContactViewModelCollection
             If DisplayMode = DisplayModeEnum.AddRecord Then
                AddAsync.Forget
             ElseIf DisplayMode = DisplayModeEnum.EditRecord Then
-               UpdateContactAsync.Forget
-               ' UpdateContactAsync is not awaited. It puts the screen back in ViewRecord with
-               ' Modified cleared once validation and the save have succeeded.
+               ' The screen goes back to ViewRecord with Modified cleared only once validation
+               ' and the save have succeeded.
+               Dim SaveContact As Func(Of Task) = Async Function()
+                                                     If Await UpdateContactAsync() Then
+                                                        Modified = False
+                                                        DisplayMode = DisplayModeEnum.ViewRecord
+                                                     End If
+                                                  End Function
+               SaveContact().Forget
             ElseIf DisplayMode = DisplayModeEnum.ResetPassword Then
                UpdatePasswordAsync.Forget
                Modified = False
@@ -1058,8 +1064,6 @@ Public Class ZendevioContactViewModelCollection
       If Await ValidateUserAsync() Then
          Dim ReplyContext As ServerReplyContext = Await CurrentListViewModel.SaveDataAsync
          If ReplyContext.Success Then
-            Modified = False
-            DisplayMode = DisplayModeEnum.ViewRecord
             If ZendevioContactChangedAction IsNot Nothing Then
                ZendevioContactChangedAction.Invoke
             End If
