@@ -679,12 +679,17 @@ Partial Public Class TuitionBillingViewModel
                      Dim LK As LKTuitionApplicantViewModel = If(Reply.Success, New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = Reply.Model}, Nothing)
 
                      'Then check if the ID has changed while this Async call has been processing (only set the result if it hasn't changed)
+                     Dim ApplyLK As Action = Sub()
+                                               If TmpTuitionApplicant = Me.TuitionApplicant Then Me.TuitionApplicant_TuitionApplicantLK = LK
+                                               ' The TuitionApplicant_ fields in every piece of this class read through the record, so an
+                                               ' empty name refreshes all of them. A failed fetch raises nothing, as before, so the
+                                               ' bindings do not re-read and queue the fetch again at once.
+                                               If LK IsNot Nothing AndAlso TmpTuitionApplicant = Me.TuitionApplicant Then RaisePropertyChanged("")
+                                             End Sub
                      If UIContext Is Nothing Then
-                       If TmpTuitionApplicant = Me.TuitionApplicant Then ApplyTuitionApplicantLK(LK)
+                       ApplyLK()
                      Else
-                       UIContext.Post(Sub(state)
-                                        If TmpTuitionApplicant = Me.TuitionApplicant Then ApplyTuitionApplicantLK(LK)
-                                      End Sub, Nothing)
+                       UIContext.Post(Sub(state) ApplyLK(), Nothing)
                      End If
                    End Function)
 
@@ -716,15 +721,6 @@ Partial Public Class TuitionBillingViewModel
 
     End Set
   End Property
-
-  ''' <summary>Stores a fetched applicant record and refreshes the properties derived from it</summary>
-  Private Sub ApplyTuitionApplicantLK(LK As LKTuitionApplicantViewModel)
-    Me.TuitionApplicant_TuitionApplicantLK = LK
-    ' The TuitionApplicant_ fields in every piece of this class read through the record, so an
-    ' empty name refreshes all of them. A failed fetch raises nothing, as before, so the
-    ' bindings do not re-read and queue the fetch again at once.
-    If LK IsNot Nothing Then RaisePropertyChanged("")
-  End Sub
 
 #Region "LK Ref Properties"
 
