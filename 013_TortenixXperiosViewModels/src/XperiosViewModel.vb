@@ -87,10 +87,12 @@ Partial Public Class XperiosViewModel
             Dim CurrentDate = Date.Now
             If CurrentDate.Month >= CurrentConfiguration.StartAcademicYearMonth Then
                 Dim yt = New Date(Date.Now.Year + 1, CurrentConfiguration.StartAcademicYearMonth, 1)
-                Return yt.AddDays(-1)
+                yt = yt.AddDays(-1)
+                Return yt
             Else
                 Dim yt = New Date(Date.Now.Year, CurrentConfiguration.StartAcademicYearMonth, 1)
-                Return yt.AddDays(-1)
+                yt = yt.AddDays(-1)
+                Return yt
             End If
         End Get
     End Property
