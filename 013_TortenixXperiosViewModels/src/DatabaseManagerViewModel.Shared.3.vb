@@ -65,8 +65,9 @@ Partial Public MustInherit Class DatabaseManagerViewModel
 
             'Wait up to 15 seconds while sync processes before checking again.
             For i As Integer = 1 To 15
-                ' ForceResync or a cancellation request cuts the wait short so the next pass
-                ' starts immediately. A missing token source counts as not cancelled.
+                ' While no sync is in progress, ForceResync or a cancellation request cuts the
+                ' wait short so the next pass starts immediately. A missing token source counts as
+                ' not cancelled.
                 If Not LocalDatabase.SyncInProgress AndAlso (LocalDatabase.ForceResync OrElse LocalDatabase.CancellationTokenSource?.IsCancellationRequested) Then Exit For
                 Await Task.Delay(1000)
             Next
