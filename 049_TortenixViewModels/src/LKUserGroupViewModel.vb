@@ -15,9 +15,9 @@ Public Class LKUserGroupViewModelCollection
             ' Nothing.
             Try
                 Dim filteredList As IEnumerable(Of LKUserGroupViewModel) = DirectCast(GetFilteredLKList(), IEnumerable(Of LKUserGroupViewModel))
-                If filteredList IsNot Nothing Then filteredList = filteredList.Where(Function(x) x.UserGroupDsc.ToLower.StartsWith(LKFilter.ToLower))
 
                 If filteredList IsNot Nothing Then
+                    filteredList = filteredList.Where(Function(x) x.UserGroupDsc.ToLower.StartsWith(LKFilter.ToLower))
                     If EnsembleViewModel.IncludeArchive = True Then
                         Return filteredList.Take(EnsembleViewModel.LookupTakeNo).ToList()
                     Else
