@@ -303,7 +303,7 @@ Public Class TeacherContractYearViewModelCollection
         ' The flag is set before the first await, but in local mode a call only returns early
         ' once AcademicYearLK is filled. Callers store the result back into
         ' LookupsLoaded, and it is always True.
-        If Me.LookupsLoaded = True AndAlso (IsDependancyViewModel OrElse m_AcademicYearLK IsNot Nothing) Then Return True
+        If Me.LookupsLoaded = True AndAlso m_AcademicYearLK IsNot Nothing Then Return True
         Me.LookupsLoaded = True
 
         ' In dependency mode the flag is still set; a later switch to local mode still loads
