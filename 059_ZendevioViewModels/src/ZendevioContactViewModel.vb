@@ -1266,19 +1266,13 @@ Public Class ZendevioContactViewModel
         ' throws here.
         ParentCollection.ZendevioADProxy = New ZendevioADProxy
 
-        Select Case ItemModel.ObjectState
+        ' When an earlier save of this model already created the directory user but stopped
+        ' before the row was written, that user is updated as for a modified contact rather than
+        ' created again.
+        Dim SaveState = ItemModel.ObjectState
+        If SaveState = ObjectStateEnum.Added AndAlso m_DirectoryUserModel Is ItemModel Then SaveState = ObjectStateEnum.Modified
+        Select Case SaveState
             Case ObjectStateEnum.Added
-                ' When an earlier save of this model already created the directory user but
-                ' stopped before the row was written, that user is updated rather than created
-                ' again, and the photo is sent as for a modified contact.
-                If m_DirectoryUserModel Is ItemModel Then
-                    Reply = Await ParentCollection.ZendevioADProxy.UpdateUserAsync(ItemModel)
-                    If Reply.Success AndAlso Thumbnail IsNot Nothing AndAlso NewThumbnail Then
-                        Reply = Await ParentCollection.ZendevioADProxy.UpdateUserThumbnailAsync(ZendevioID, Thumbnail)
-                        If Reply.Success Then NewThumbnail = False
-                    End If
-                    Return Reply
-                End If
                 ' A new contact has no directory user yet, so one is created from the whole model.
                 ' The reply carries the ID the directory assigned.
                 Dim CreateReply = Await ParentCollection.ZendevioADProxy.CreateUserAsync(ItemModel)
