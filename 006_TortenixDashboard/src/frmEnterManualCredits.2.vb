@@ -353,7 +353,7 @@ Partial Public Class frmEnterManualCredits
 
     Private Sub AssignLineNos(tblDLCredit As tblDLCredit)
         Dim LineNo As Integer = 1
-        For Each crLn In tblDLCredit.tblDLCreditLines
+        For Each crLn In tblDLCredit.tblDLCreditLines.Where(Function(o) o.ChangeTracker.State <> ObjectState.Deleted)
             crLn.TransLineNo = LineNo
             LineNo += 1
         Next
