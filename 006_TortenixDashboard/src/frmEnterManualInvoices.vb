@@ -483,7 +483,7 @@ Public Class frmEnterManualInvoices
             Exit Function
         End If
 
-        If tblDLInvoice.tblDLInvoiceLines.Count < 1 Then
+        If Not tblDLInvoice.tblDLInvoiceLines.Any(Function(l) l.ChangeTracker.State <> Tortenix.DataObject.Models.ObjectState.Deleted) Then
             CoreFunctions.ShowErrorMessage("Please enter invoice details", "Manual Invoices")
             Valid = False
             Exit Function
