@@ -77,6 +77,8 @@ Public Class frmEnterNewDebtorAccountNo
         ' Reset the modified flag
         Modified = False
 
+        blnReturn = True
+
         Return blnReturn
 
     End Function
