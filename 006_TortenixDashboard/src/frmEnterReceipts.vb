@@ -31,6 +31,7 @@ Public Class frmEnterReceipts
     ''' write-off.
     ''' </summary>
     Private m_writeOffReasonDict As Dictionary(Of Guid, Guid)
+    Private m_writeOffAllocations As New List(Of tblLedgerAllocation)
 
     Protected Overrides Sub SetFunctionKey()
         Me.m_FunctionKey = "EnterReceipts"
@@ -162,6 +163,10 @@ Public Class frmEnterReceipts
     ''' </summary>
     Private Sub CreateJournals()
 
+        For Each l_Old In m_writeOffAllocations
+            m_listAllocationItem.Remove(l_Old)
+        Next
+        m_writeOffAllocations.Clear()
         m_tblJournal = New tblJournal
         m_tblJournal.TransNo = 0
 
@@ -176,7 +181,7 @@ Public Class frmEnterReceipts
                 End Using
                 Dim l_JnlLne As New tblJournalLine
 
-                l_JnlLne.TransLineNo = 1
+                l_JnlLne.TransLineNo = CShort(m_tblJournal.tblJournalLines.Count + 1)
                 l_JnlLne.BillingPeriod = l_Invoice.BillingPeriod
                 ' The journal line carries the write-off as a negative value.
                 l_JnlLne.TransValue = -(row.Cells("WriteOffAmount").Value)
@@ -220,11 +225,12 @@ Public Class frmEnterReceipts
                         l_LedgerAllocation.DebitTransLineID = payslipLine.TransLineID
                         l_LedgerAllocation.Amount = -(writeOffValue)
                         l_LedgerAllocation.CreditTransType = 810
-                        ' Ties each allocation to the write-off journal and its single line,
-                        ' numbered 1.
+                        ' Ties each allocation to the write-off journal and the journal line
+                        ' for this row.
                         l_LedgerAllocation.CreditTransID = m_tblJournal.TransID
                         l_LedgerAllocation.CreditTransLineID = l_JnlLne.TransLineID
                         m_listAllocationItem.Add(l_LedgerAllocation)
+                        m_writeOffAllocations.Add(l_LedgerAllocation)
                         Exit For
                     Else
                         Dim l_LedgerAllocation As New tblLedgerAllocation
@@ -236,6 +242,8 @@ Public Class frmEnterReceipts
                         l_LedgerAllocation.CreditTransID = m_tblJournal.TransID
                         l_LedgerAllocation.CreditTransLineID = l_JnlLne.TransLineID
                         m_listAllocationItem.Add(l_LedgerAllocation)
+                        m_writeOffAllocations.Add(l_LedgerAllocation)
+                        writeOffValue = writeOffValue - l_OutGoing
                     End If
                 Next
             End If
@@ -381,6 +389,10 @@ Public Class frmEnterReceipts
     End Function
     Private Sub NewReceipt()
         Me.m_tblPayslip.tblPayslipLines.Clear()
+        m_listAllocationItem.Clear()
+        m_writeOffAllocations.Clear()
+        m_dictionarySublineAlloc.Clear()
+        m_writeOffReasonDict = Nothing
         txtReceiptRef.Text = ""
 
         Me.m_tblPayslip = New tblPayslip
