@@ -118,6 +118,8 @@ Public Class frmEnterTimesheets
         If Modified Then
             If Me.RequestUpdate Then 'if the user does save the data or abort the save ging back into the frm then modified will be false,otherwise the process stops!
                 Modified = False
+            Else
+                Exit Sub
             End If
         End If
 
@@ -134,6 +136,8 @@ Public Class frmEnterTimesheets
         If Modified Then
             If Me.RequestUpdate Then 'if the user does save the data or abort the save ging back into the frm then modified will be false,otherwise the process stops!
                 Modified = False
+            Else
+                Exit Sub
             End If
         End If
 
@@ -420,6 +424,11 @@ Public Class frmEnterTimesheets
                 .VenueDsc = VenueDsc
                 .TaskResult = TaskResult
             End With
+            ' Grid values are copied into the entities first, so rebinding keeps unsaved edits.
+            dgTimesheets.UpdateData()
+            For Each dr As Infragistics.Win.UltraWinGrid.UltraGridRow In dgTimesheets.Rows.GetFilteredInNonGroupByRows
+                FormattblDiaryUser(dr)
+            Next
             ' This refers to the same list as listDiaryUser, so the new record also goes into the
             ' save pass.
             Dim listDiaryUsers As List(Of dtoDiaryUser) = Me.listDiaryUser
