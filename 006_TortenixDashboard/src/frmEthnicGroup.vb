@@ -59,6 +59,7 @@ Public Class frmEthnicGroup
         If tblEthnicGroup Is Nothing Then
             tblEthnicGroup = New tblEthnicGroup
             Me.Exists = False
+            Me.PadlockExtender1.SetEnablePadlock(Me.txtEthnicGroupDsc, Tortenix.CoreV4.EnableType.Open)
         End If
         ID = tblEthnicGroup.EthnicGroup
         Me.RecordCardDTO = tblEthnicGroup
