@@ -759,6 +759,8 @@ Public Class frmExternalSync
             ' the end of this block.
             m_Exporting = True
 
+            Try
+
             Me.Cursor = Cursors.WaitCursor
 
             setStatusText("Exporting Items - Please Wait")
@@ -820,9 +822,13 @@ Public Class frmExternalSync
 
             End If
 
+            Finally
+
             Me.Cursor = Cursors.Default
 
             m_Exporting = False
+
+            End Try
 
 
         End If
