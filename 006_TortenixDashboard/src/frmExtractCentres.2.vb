@@ -385,17 +385,17 @@ Partial Public Class frmExtractCentres
             extractCriteria.SpecificCentre = cbxCentreSpecific.Value
         End If
 
-        ' These filters follow the check boxes alone, not the centre radio buttons. A ticked box
-        ' still adds its combo value when a specific centre is chosen.
-        If chkArea.Checked Then
+        ' These filters only apply when extracting across all centres, matching the combos
+        ' shown by rdoCentre_CheckedChanged.
+        If rdoCentresAll.Checked AndAlso chkArea.Checked Then
             extractCriteria.Area = cbxArea.Value
         End If
 
-        If chkSector.Checked Then
+        If rdoCentresAll.Checked AndAlso chkSector.Checked Then
             extractCriteria.Department = cbxSector.Value
         End If
 
-        If chkChargeCategory.Checked Then
+        If rdoCentresAll.Checked AndAlso chkChargeCategory.Checked Then
             extractCriteria.ChargeCategory = cbxChargeCategory.Value
         End If
 
