@@ -184,13 +184,13 @@ Public Class frmExtractOpportunities
                     tmpMailMerge.Display(Me.DynamicMenuItem.CommunicationInfo, ds.Tables(0), Extended)
                 End If
             Else
-                Dim lstComInfos = Common.PluginDefinition.GetCommunicationInfo("tblPupilpayer")
+                Dim lstComInfos = Common.PluginDefinition.GetCommunicationInfo("tblopportunity")
 
                 'Display the mail merge selection for top level merge
                 Dim tmpMailMerge As New Tortenix.CoreV4.frmWordMailMerge
                 Dim dashCommunicationInfo As New DashboardCommunicationInfo
-                Dim lstDocs As List(Of String) = dashCommunicationInfo.GetMultipleWordDocumentList("PupilPayerIndividual")
-                tmpMailMerge.Display(lstComInfos(0), ds.Tables(0), lstDocs, "PuplPayer", Extended)
+                Dim lstDocs As List(Of String) = dashCommunicationInfo.GetMultipleWordDocumentList("Opportunity")
+                tmpMailMerge.Display(lstComInfos(0), ds.Tables(0), lstDocs, "Opportunity", Extended)
             End If
 
         Else
