@@ -165,8 +165,8 @@ Partial Public Class frmExtractResources
         ' Checked state.
         If Not Me.chkResourceCategory.Checked Then
             Me.chkResourceGroup.Checked = False
-            If Not Me.chkResourceGroup.Checked Then Me.chkResourceType.Checked = False
         End If
+        If Not Me.chkResourceGroup.Checked Then Me.chkResourceType.Checked = False
 
     End Sub
 
@@ -236,11 +236,11 @@ Partial Public Class frmExtractResources
             params.HireToDate = PDRHire.ToDate
         End If
 
-        ' If more than one of these ticks is set, the later line wins, so teacher overrides
-        ' centre, which overrides school.
-        If Me.chkSchoolSpecific.Checked Then params.SpecificVenueOrTeacher = cbxSchoolSpecific.Value
-        If Me.chkCentreSpecific.Checked Then params.SpecificVenueOrTeacher = cbxCentreSpecific.Value
-        If Me.chkTeacherSpecific.Checked Then params.SpecificVenueOrTeacher = cbxTeacherSpecific.Value
+        ' Only the tick shown for the chosen hire type applies; a tick left set under another
+        ' hire type is hidden and ignored.
+        If Me.chkSchoolSpecific.Checked AndAlso (Me.rdoHireSchool.Checked OrElse Me.rdoHireSchoolPupil.Checked) Then params.SpecificVenueOrTeacher = cbxSchoolSpecific.Value
+        If Me.chkCentreSpecific.Checked AndAlso Me.rdoHireCentre.Checked Then params.SpecificVenueOrTeacher = cbxCentreSpecific.Value
+        If Me.chkTeacherSpecific.Checked AndAlso Me.rdoHireTeacher.Checked Then params.SpecificVenueOrTeacher = cbxTeacherSpecific.Value
 
         ' Repair dates are only set when the repair option is chosen. Otherwise the repair fields
         ' keep their defaults.
