@@ -431,11 +431,19 @@ Partial Public Class frmExtractTeacher
                 Call CoreFunctions.ShowErrorMessage("Please enter a valid time", "Teacher Extract")
                 Return ""
             End Try
-            ' Both bounds are built as text from the chosen date and the time, then parsed back
-            ' with the current culture. For example, 10:00 plus 90 minutes gives AvailableTo at
-            ' 11:30 on the chosen date.
-            dto.AvailableFrom = DateTime.Parse(dte.Date & " " & tme)
-            dto.AvailableTo = DateTime.Parse(dte.Date & " " & tme.AddMinutes(txtMinutes.Text))
+            Dim mins As Double
+            Try
+                mins = txtMinutes.Text
+            Catch
+                Call CoreFunctions.ShowErrorMessage("Please enter a valid number of minutes", "Teacher Extract")
+                Return ""
+            End Try
+            ' The start is built as text from the chosen date and the time, then parsed back with
+            ' the current culture, and the end adds the minutes to it. For example, 10:00 plus 90
+            ' minutes gives AvailableTo at 11:30 on the chosen date.
+            Dim fromTime As Date = DateTime.Parse(dte.Date & " " & tme)
+            dto.AvailableFrom = fromTime
+            dto.AvailableTo = fromTime.AddMinutes(mins)
         End If
 
         Dim ret As New Tortenix.DataObject.dtoExtactResult
