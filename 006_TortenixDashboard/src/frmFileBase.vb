@@ -175,6 +175,7 @@ Public Class frmFileBase
                     Dim objAbout As frmAbout
                     objAbout = New frmAbout
                     objAbout.ShowDialog()
+                    objAbout.Dispose()
                 Case "New"
                     NewCommand()
                 Case "Open"
@@ -238,6 +239,7 @@ Public Class frmFileBase
         ' measuring 120.4 wide gives a width of 125.
         objGraphics = StatusBar.CreateGraphics
         objSizeF = objGraphics.MeasureString(ProgressText, Me.Font)
+        objGraphics.Dispose()
         StatusBar.Panels(0).Width = CInt(objSizeF.Width + 5)
         StatusBar.Panels(0).Text = ProgressText
         StatusBar.Panels(1).ProgressBarInfo.ShowLabel = ShowLabel
