@@ -84,9 +84,11 @@ Public Class frmGetImage
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        If btnStopCapture.Enabled Then ClosePreviewWindow()
         MyBase.Close()
     End Sub
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        If btnStopCapture.Enabled Then ClosePreviewWindow()
         MyBase.Close()
     End Sub
 
@@ -160,7 +162,7 @@ Public Class frmGetImage
 
 
         Try
-            Dim FileStream As New IO.FileStream(dlgOpenFile.FileName, IO.FileMode.Open, IO.FileAccess.Read)
+            Using FileStream As New IO.FileStream(dlgOpenFile.FileName, IO.FileMode.Open, IO.FileAccess.Read)
             ' 262144 bytes is 256 x 1024. Event images get four times that, 1048576 bytes, and the
             ' limit is strict, so a file of exactly that size is refused.
             Dim MaxFileSize As Integer = 262144
@@ -170,8 +172,10 @@ Public Class frmGetImage
 
             If FileStream.Length < MaxFileSize Then
                 ' Image.FromStream needs its stream to stay open for as long as the image is used,
-                ' so the stream must not be closed while the picture box shows it.
-                pbxPhoto.Image = Image.FromStream(FileStream)
+                ' so the picture box is given a copy and the stream can then be closed.
+                Using loaded As Image = Image.FromStream(FileStream)
+                    pbxPhoto.Image = New Bitmap(loaded)
+                End Using
             Else
                 Dim sMax As String = ""
                 If m_isEventImage Then
@@ -182,6 +186,7 @@ Public Class frmGetImage
 
                 ShowErrorMessage($"The file that you have selected it too large please make sure it is less that {sMax}.", "Photo")
             End If
+            End Using
         Catch ex As Exception
             ShowErrorMessage(ex.Message, "Photo")
         End Try
