@@ -71,8 +71,13 @@ Public Class frmGovPosition
 
     Public Overrides Function UpdateOK() As Boolean
         Try
+            Dim UpdateLookup As Boolean = CurDisplayType = CoreV4.formDisplayType.Modify AndAlso Not (tblGovPosition.ChangeTracker.State = DataObject.Models.ObjectState.Added)
+            'Do the Function Update procedure Here
+            Using o As New GovPosition(ConnectionKey)
+                o.UpdateGovPosition(UpdateContext, tblGovPosition)
+            End Using
             'Update the Lookup view by directly manipulating the view data
-            If CurDisplayType = CoreV4.formDisplayType.Modify AndAlso Not (tblGovPosition.ChangeTracker.State = DataObject.Models.ObjectState.Added) Then
+            If UpdateLookup Then
                 Dim LookupRecord As DataObject.dtoGovPositionLookup
                 If Exists Then
                     LookupRecord = LKbm.Current
@@ -89,10 +94,6 @@ Public Class frmGovPosition
                 LKbm.Position -= 1
                 LKbm.Position = LKpos
             End If
-            'Do the Function Update procedure Here
-            Using o As New GovPosition(ConnectionKey)
-                o.UpdateGovPosition(UpdateContext, tblGovPosition)
-            End Using
             ' Cleared only after a successful save; a False return leaves the card marked as
             ' modified.
             Modified = False
