@@ -84,9 +84,15 @@ Public Class frmGovType
     Public Overrides Function UpdateOK() As Boolean
         Dim objDTO As dtoGovTypeLookup
         Try
+            Dim bDeleted As Boolean = (tblGovType.ChangeTracker.State = ObjectState.Deleted)
+
+            Using objGovType As New GovType(Common.ConnectionKey)
+                objGovType.UpdateGovType(Me.UpdateContext, tblGovType)
+            End Using
+
             If Me.CurDisplayType = formDisplayType.Edit Then
                 ' Deleted records are not written back into the list.
-                If tblGovType.ChangeTracker.State <> ObjectState.Deleted Then
+                If Not bDeleted Then
                     ' Existing records update the current list row; new ones append a row.
                     If Exists Then
                         objDTO = LKbm.Current
@@ -104,10 +110,6 @@ Public Class frmGovType
                     LKbm.Position = LKpos
                 End If
             End If
-
-            Using objGovType As New GovType(Common.ConnectionKey)
-                objGovType.UpdateGovType(Me.UpdateContext, tblGovType)
-            End Using
 
             Modified = False
 
