@@ -166,6 +166,7 @@ Public Class frmGovernor
         DisclosureDocumentsDisplayed = False
         ApplicationsDisplayed = False
         MeetingDisplayed = False
+        AppointmentDisplayed = False
 
         showAppointment()
         ' Meetings read the appointment list, so appointments must be displayed before this line.
@@ -174,6 +175,7 @@ Public Class frmGovernor
         ' through SelectedTabChanged.
         If tabDetail.Tabs("DisclosureDocuments").Active Then showDisclosureDocuments()
         If tabDetail.Tabs("Meetings").Active Then showMeetings()
+        If tabDetail.Tabs("Application").Active Then showApplications()
         ' The function key and the governor key together identify the correspondence that is
         ' shown.
         TortenixCustomerNotes1.Display(Me.m_FunctionKey, tblGovernor.Governor, New dShowPopupMenu(AddressOf ShowPopupMenu))
