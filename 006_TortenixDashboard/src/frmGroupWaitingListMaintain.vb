@@ -76,7 +76,10 @@ Public Class frmGroupWaitingListMaintain
         AddHandler dtStartDate.Validating, AddressOf FormDataChanged
 
         AddHandler chkResourceGroup.CheckedChanged, AddressOf FormDataChanged
-        AddHandler cbxGroup.ValueChanged, AddressOf FormDataChanged
+        AddHandler cbxResourceGroup.ValueChanged, AddressOf FormDataChanged
+        AddHandler chkTeacher.CheckedChanged, AddressOf FormDataChanged
+        AddHandler cbxTeacher.ValueChanged, AddressOf FormDataChanged
+        AddHandler optHire.ValueChanged, AddressOf FormDataChanged
 
         AddHandler cbxSubject.ValueChanged, AddressOf FormDataChanged
         AddHandler txtNotes.ValueChanged, AddressOf FormDataChanged
@@ -98,7 +101,10 @@ Public Class frmGroupWaitingListMaintain
         RemoveHandler dtStartDate.Validating, AddressOf FormDataChanged
 
         RemoveHandler chkResourceGroup.CheckedChanged, AddressOf FormDataChanged
-        RemoveHandler cbxGroup.ValueChanged, AddressOf FormDataChanged
+        RemoveHandler cbxResourceGroup.ValueChanged, AddressOf FormDataChanged
+        RemoveHandler chkTeacher.CheckedChanged, AddressOf FormDataChanged
+        RemoveHandler cbxTeacher.ValueChanged, AddressOf FormDataChanged
+        RemoveHandler optHire.ValueChanged, AddressOf FormDataChanged
 
         RemoveHandler cbxSubject.ValueChanged, AddressOf FormDataChanged
         RemoveHandler txtNotes.ValueChanged, AddressOf FormDataChanged
@@ -237,8 +243,8 @@ Public Class frmGroupWaitingListMaintain
             txtNotes.Text = .Notes
 
 
-            txtPayerName.Text = m_tblDebtorContact.Title & " " & m_tblDebtorContact.FirstName & " " & m_tblDebtorContact.LastName
-            txtPupilName.Text = m_tblPupilContact.FirstName & " " & m_tblPupilContact.LastName
+            If m_tblDebtorContact IsNot Nothing Then txtPayerName.Text = m_tblDebtorContact.Title & " " & m_tblDebtorContact.FirstName & " " & m_tblDebtorContact.LastName
+            If m_tblPupilContact IsNot Nothing Then txtPupilName.Text = m_tblPupilContact.FirstName & " " & m_tblPupilContact.LastName
 
             If .Remission.HasValue Then
                 chkRemission.Checked = True
@@ -325,7 +331,7 @@ Public Class frmGroupWaitingListMaintain
         ' Search results reach the form outside the control handlers, so Modified is set at the
         ' end of this method.
         If PupilLKItem IsNot Nothing Then
-            m_Debtor = PupilPayerLKItem.ID.Value
+            m_PupilId = PupilLKItem.ID.Value
 
             txtPupilName.Text = PupilLKItem.FirstName & " " & PupilLKItem.LastName
 
@@ -433,8 +439,8 @@ Public Class frmGroupWaitingListMaintain
                 Return False
             End If
 
-            ' Debtor is a Guid, so comparing it with Nothing tests for Guid.Empty.
-            If .Debtor = Nothing Then
+            ' m_Debtor is a Guid, so comparing it with Nothing tests for Guid.Empty.
+            If m_Debtor = Nothing Then
                 CoreFunctions.ShowErrorMessage("You must specify a Payer in order to continue", "Payer Details")
                 Return False
             End If
