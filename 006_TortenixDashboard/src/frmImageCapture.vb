@@ -35,7 +35,6 @@ Public Class frmImageCapture
 
     Private Sub GetScreenRectangle()
         MouseHook.InstallHook()
-        MouseHook.RemoveHook()
     End Sub
 
     'Mouse Events
@@ -47,6 +46,7 @@ Public Class frmImageCapture
 
     Private Sub MouseHook_MouseUp(sender As Object, e As Tortenix.CoreV4.WindowsHookLib.MouseEventArgs) Handles MouseHook.MouseUp
         RectEndPoint = e.Location
+        MouseHook.RemoveHook()
     End Sub
 
     Private Sub MouseHook_MouseClick1(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles MouseHook.MouseClick
@@ -66,10 +66,11 @@ Public Class frmImageCapture
         ' A zero handle gives a Graphics over the whole screen, so hook coordinates are drawn as
         ' screen coordinates.
         objGraphics = Graphics.FromHwnd(New IntPtr(0))
-        ' Start (100,50) and end (300,200) give a 200x150 rectangle; an end left of or above the
-        ' start gives a negative width or height.
-        Dim objRectangleF As Rectangle = New Rectangle(RectStartPoint, New Size(RectEndPoint.X - RectStartPoint.X, RectEndPoint.Y - RectStartPoint.Y))
+        ' Start (100,50) and current point (300,200) give a 200x150 rectangle; a current point left
+        ' of or above the start gives the rectangle spanning back to the start.
+        Dim objRectangleF As Rectangle = New Rectangle(Math.Min(RectStartPoint.X, e.Location.X), Math.Min(RectStartPoint.Y, e.Location.Y), Math.Abs(e.Location.X - RectStartPoint.X), Math.Abs(e.Location.Y - RectStartPoint.Y))
         objGraphics.DrawRectangle(Pens.Red, objRectangleF)
+        objGraphics.Dispose()
     End Sub
     ''' <summary>
     ''' Both points stay (0,0) until the hook reports a press and a release.
