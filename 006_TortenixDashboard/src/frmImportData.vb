@@ -40,6 +40,7 @@ Public Class frmImportData
                 lblSubTitle.Text = "Please read the instructions below."
             Case 2 'Import file selection
                 btnCancel.Enabled = True
+                btnNext.Enabled = True
                 lblTitle.Text = "Data Import - " & m_ImportTypeText
                 lblSubTitle.Text = "Select the file containing the data to be imported."
             Case 3 'Validation
@@ -165,6 +166,7 @@ Public Class frmImportData
 
         ' m_resultState is only assigned by a successful "ImportData" report.
         Dim result As DataImportResult = m_resultState
+        If result Is Nothing Then Return
         If d.ShowDialog = Windows.Forms.DialogResult.OK Then
             Using sw As New IO.StreamWriter(d.FileName)
                 For Each errorMsg In result.Information
