@@ -207,6 +207,7 @@ Public Class frmInputBase
             Case "AboutTortenix"
                 Dim frmA As New frmAbout
                 frmA.ShowDialog()
+                frmA.Dispose()
 
             Case "New"
                 If RequestUpdate() Then
@@ -251,6 +252,7 @@ Public Class frmInputBase
             Case "Undo"
                 ClearForm()
                 UpdateContext = New UpdateContext(Common.CurrenttblUser.UserID, m_FunctionKey)
+                Modified = False
             Case Else
                 ' Keys not handled above go to ToolBarClick first. The base version returns False,
                 ' so ToolClick is raised unless a screen overrides it.
