@@ -161,8 +161,8 @@ Public Class frmMergeContacts
 
             If currentmatch.Merge Then
                 ' The flag is cleared before the server call. After a failure, the pairs already
-                ' processed, including the failing one, are unmarked, while later pairs keep their
-                ' flags. MergeCount is not reset on that early return.
+                ' merged are unmarked, while the failing pair and later pairs keep their flags.
+                ' MergeCount counts only the pairs still marked.
                 currentmatch.Merge = False
 
                 Dim rc As Tortenix.Xperios.Core.ServerReplyContext = Nothing
@@ -171,8 +171,20 @@ Public Class frmMergeContacts
                 End Using
                 If rc.Success = False Then
                     ShowErrorMessage("Problem Performing merge - " + rc.ErrorContext.Message, "Contact Merge")
-                    Return True
+                    currentmatch.Merge = True
+                    RibbonTab.Groups(0).Tools("Undo").SharedProps.Enabled = True
+                    RibbonTab.Groups(0).Tools("Quit").SharedProps.Enabled = True
+                    RibbonTab.Groups(1).Tools("ContactMerge_Merge").SharedProps.Enabled = True
+                    RibbonTab.Groups(1).Tools("ContactMerge_AutoMerge").SharedProps.Enabled = True
+                    RibbonTab.Groups(1).Tools("ContactMerge_Clear").SharedProps.Enabled = True
+                    RibbonTab.Groups(1).Tools("ContactMerge_Skip").SharedProps.Enabled = True
+                    RibbonTab.Groups(1).Tools("ContactMerge_Previous").SharedProps.Enabled = True
+                    CurrentIndex -= 1
+                    Modified = True
+                    LoadCurrentContact()
+                    Return False
                 End If
+                MergeCount -= 1
             End If
             Console.WriteLine(CurrentIndex)
         Next
@@ -227,11 +239,12 @@ Public Class frmMergeContacts
             Close()
         Else
             ListOfMatches = listReplyContext.ObjectList
-            ' With an empty list, the lines after Close still run. LoadCurrentContact does nothing
+            ' With an empty list, the handler stops after Close. LoadCurrentContact does nothing
             ' when the list is empty.
             If ListOfMatches.Count = 0 Then
                 ShowMessage("No Contacts to Merge", "Contact Merge")
                 Close()
+                Exit Sub
             End If
             RibbonTab.Groups(0).Tools("Undo").SharedProps.Enabled = True
             RibbonTab.Groups(0).Tools("Quit").SharedProps.Enabled = True
