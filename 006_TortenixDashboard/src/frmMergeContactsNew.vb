@@ -92,9 +92,9 @@ Public Class frmMergeContactsNew : Inherits frmPrintBase
         aReport.RunTimeLocalFields.Add("__ReportBusinessName", CoreV4.Common.curConfiguration.BusinessName)
         aReport.RunTimeLocalFields.Add("__ReportTitle", "List Contact Merge")
         aReport.RunTimeLocalFields.Add("__ReportPrintDate", Now.Date)
-        ' The report covers today only, from 00:00:00 to 23:59:00 local time.
+        ' The report covers today only, from 00:00:00 to 23:59:59.997 local time.
         aReport.ReportSQLCommand.Parameters.AddWithValue("@FromDate", New Date(Now.Year, Now.Month, Now.Day, 0, 0, 0))
-        aReport.ReportSQLCommand.Parameters.AddWithValue("@ToDate", New Date(Now.Year, Now.Month, Now.Day, 23, 59, 0))
+        aReport.ReportSQLCommand.Parameters.AddWithValue("@ToDate", New Date(Now.Year, Now.Month, Now.Day, 23, 59, 59, 997))
         aReport.ReportSQLCommand.CommandText = "rptx_ContactMerge"
         aReport.ReportSQLCommand.CommandType = CommandType.StoredProcedure
 
