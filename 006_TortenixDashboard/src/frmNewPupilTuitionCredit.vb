@@ -164,7 +164,7 @@ Public Class frmNewPupilTuitionCredit
                 .PaymentNotes = IIf(txtPaymentNotes.Value Is Nothing, "", txtPaymentNotes.Value)
                 .TotalPaid = txtTotalPaid.Value
                 .PaymentType = optPaymentType.Value
-                .ChequeNo = IIf(True, txtChequeNo.Text, "")
+                .ChequeNo = IIf(payType = PaymentType.Cheque, txtChequeNo.Text, "")
                 ' This later assignment replaces the Date.Now value set above, so the picker's
                 ' date is the one stored.
                 .DateCreated = dtpDateCreated.Value
