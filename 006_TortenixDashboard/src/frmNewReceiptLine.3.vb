@@ -118,7 +118,7 @@ Partial Public Class frmNewReceiptLine
                     Case 3
                         optAccountType.Value = "P"
                         m_pupilPayer = tblDebtor.Debtor
-                        txtPayerName.Text = tblDebtor.tblContactByDebtor.Title & " " & tblDebtor.tblContactByDebtor.FirstName & " " & tblDebtor.tblContactByDebtor.MiddleName & tblDebtor.tblContactByDebtor.LastName
+                        txtPayerName.Text = tblDebtor.tblContactByDebtor.Title & " " & tblDebtor.tblContactByDebtor.FirstName & " " & tblDebtor.tblContactByDebtor.MiddleName & " " & tblDebtor.tblContactByDebtor.LastName
                         txtPayerAddress.Text = tblDebtor.tblContactByDebtor.AddressLine1 & ControlChars.NewLine
                         ' A blank second address line is skipped, but Town, County and PostCode
                         ' are always appended.
@@ -211,7 +211,7 @@ Partial Public Class frmNewReceiptLine
 
                 For Each row In dgOutstandingInvoices.Rows
                     dataRow = row.ListObject
-                    ' CDbl throws for non-numeric invoice text. The empty Catch below discards
+                    ' CDbl throws for non-numeric invoice text. The Catch below reports
                     ' that, and then nothing is allocated.
                     If CDbl(txtInvoiceNo.Text) = dataRow.DocumentNo Then
                         OutstandingAmount = dataRow.OutStanding
@@ -309,11 +309,10 @@ Partial Public Class frmNewReceiptLine
                     End If
                 Next
 
-                setAllocatedAmount()
-                setLedgercodeEditMode()
-
                 bstblPayslipSubLines.DataSource = m_tblPayslipAllocationList
                 dgAllocationLines.DataBind()
+                setAllocatedAmount()
+                setLedgercodeEditMode()
                 m_DictSublineAlloc.Clear()
                 ' Detail allocation opens the allocation tab and shows the running total.
                 If m_useDetailAllocation Then
@@ -325,6 +324,7 @@ Partial Public Class frmNewReceiptLine
                 End If
 
             Catch ex As Exception
+                CoreFunctions.ShowErrorMessage("The receipt could not be allocated due to the following error - " & ex.Message, "Read Invoice")
             Finally
                 AddHandler dgAllocationLines.BeforeCellUpdate, AddressOf dgAllocationLines_BeforeCellUpdate
                 AddHandler dgAllocationLines.AfterCellUpdate, AddressOf dgInvoiceLines_AfterCellUpdate
@@ -401,7 +401,7 @@ Partial Public Class frmNewReceiptLine
                 .Amount = -(newoutstanding)
             End With
             ' Dictionary.Add throws if this sub-line ID is already a key. Any such failure ends up
-            ' in ProcessInvoice's empty Catch.
+            ' in ProcessInvoice's Catch, which reports it.
             m_DictSublineAlloc.Add(tblPayslipAllocation.TransLineSubLineID, tempLedgerAlloc.LedgerAllocationID)
             m_tblPayslipAllocationList.Add(tblPayslipAllocation)
             m_tempAllocationItem.Add(tempLedgerAlloc)
