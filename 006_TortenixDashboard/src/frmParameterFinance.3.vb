@@ -56,7 +56,8 @@ Partial Public Class frmParameterFinance
             DisplayData()
             Modified = False
             Return True
-        Catch
+        Catch ex As Exception
+            CoreFunctions.ShowErrorMessage(ex.Message, "Update Error")
             Return False
         End Try
     End Function
