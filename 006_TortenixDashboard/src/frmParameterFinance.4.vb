@@ -493,11 +493,19 @@ Partial Public Class frmParameterFinance
 		chkAlternativeDDRate.Checked = m_tblParameterFinance.UseAlternateDDRate
 
 		Using oDL As New LedgerCode(CoreV4.Common.ConnectionKey)
-			IIf(m_tblParameterFinance.DDLedgerCodeID Is Nothing, cbxDDLedgerCode.Value = oDL.LedgerCodeLookup(False)(0).ID, cbxDDLedgerCode.Value = m_tblParameterFinance.DDLedgerCodeID)
+			If m_tblParameterFinance.DDLedgerCodeID Is Nothing Then
+				cbxDDLedgerCode.Value = oDL.LedgerCodeLookup(False)(0).ID
+			Else
+				cbxDDLedgerCode.Value = m_tblParameterFinance.DDLedgerCodeID
+			End If
 			IIf(m_tblParameterFinance.DDBillingType Is Nothing, cbxDDLedgerCode.Value = oDL.LedgerCodeLookup(False)(0).ID, cbxDDLedgerCode.Value = m_tblParameterFinance.DDLedgerCodeID)
 		End Using
 		Using oDL As New Department(CoreV4.Common.ConnectionKey)
-			IIf(m_tblParameterFinance.DDDepartment Is Nothing, cbxDDDepartment.Value = oDL.DepartmentLookup(False)(0).ID, cbxDDDepartment.Value = m_tblParameterFinance.DDDepartment)
+			If m_tblParameterFinance.DDDepartment Is Nothing Then
+				cbxDDDepartment.Value = oDL.DepartmentLookup(False)(0).ID
+			Else
+				cbxDDDepartment.Value = m_tblParameterFinance.DDDepartment
+			End If
 		End Using
 
 		chkOverallHighestCharge.Checked = m_tblParameterFinance.OverallHighestCharge
