@@ -320,7 +320,7 @@ Partial Class frmParameterFinance
         '
         Me.curSchoolEnrolmentFee.Location = New System.Drawing.Point(46, 112)
         Me.curSchoolEnrolmentFee.MaskInput = "£nnn.nn"
-        Me.curSchoolEnrolmentFee.MaxValue = New Decimal(New Integer() {9999, 0, 0, 65536})
+        Me.curSchoolEnrolmentFee.MaxValue = New Decimal(New Integer() {99999, 0, 0, 131072})
         Me.curSchoolEnrolmentFee.MinValue = New Decimal(New Integer() {0, 0, 0, 0})
         Me.curSchoolEnrolmentFee.Name = "curSchoolEnrolmentFee"
         Me.curSchoolEnrolmentFee.Size = New System.Drawing.Size(56, 21)
