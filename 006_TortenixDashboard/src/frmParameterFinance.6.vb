@@ -562,6 +562,8 @@ Partial Public Class frmParameterFinance
 			m_tblParameterFinance.Group4Discount = 0
 			m_tblParameterFinance.GroupXDiscount = 0
 
+		Else
+			m_tblParameterFinance.OverallHighestCharge = False
 		End If
 
 		' The number of free terms is converted to Integer, not Int16 like the letter counts.
