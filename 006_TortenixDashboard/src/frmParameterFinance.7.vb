@@ -32,7 +32,7 @@ Partial Public Class frmParameterFinance
         AddHandler nudDaysBeforeLetter2.ValueChanged, AddressOf FormDataChanged
         AddHandler nudDaysBeforeLetter3.ValueChanged, AddressOf FormDataChanged
         AddHandler nudDaysBeforeLetter4.ValueChanged, AddressOf FormDataChanged
-        AddHandler txtSharedLocation.TextChanged, AddressOf FormDataChanged
+        AddHandler txtGroupEnrolmentText.TextChanged, AddressOf FormDataChanged
         AddHandler cbxVATCode.ValueChanged, AddressOf FormDataChanged
         ' A radio switch raises CheckedChanged on both the button losing its check and the one
         ' gaining it. One click within a group therefore calls FormDataChanged twice.
