@@ -76,9 +76,15 @@ Public Class frmPayScale
     End Function
     Public Overrides Function UpdateOK() As Boolean
         Try
+            ' Read before the save, which accepts the changes and so resets a deleted record's
+            ' state.
+            Dim IsDeleted As Boolean = (tblPayScale.ChangeTracker.State = ObjectState.Deleted)
+            Using Mgr As New PayScale(CoreV4.Common.ConnectionKey)
+                Mgr.UpdatePayScale(UpdateContext, tblPayScale)
+            End Using
             ' The lookup list is only touched in Maintenance mode and never for a record marked
             ' deleted.
-            If (CurDisplayType = formDisplayType.Maintenance) AndAlso (tblPayScale.ChangeTracker.State <> ObjectState.Deleted) Then
+            If (CurDisplayType = formDisplayType.Maintenance) AndAlso Not IsDeleted Then
                 Dim Entry As dtoPayScaleLookup
                 ' An existing record edits the current lookup entry, and a new one appends its
                 ' own.
@@ -99,9 +105,6 @@ Public Class frmPayScale
                 LKbm.Position = LKpos
 
             End If
-            Using Mgr As New PayScale(CoreV4.Common.ConnectionKey)
-                Mgr.UpdatePayScale(UpdateContext, tblPayScale)
-            End Using
             ' Cleared only after a successful save; on an exception Modified stays set and False
             ' is returned.
             Modified = False
