@@ -35,7 +35,7 @@ Public Class frmPreferences
             Dim item As UltraListViewItem = Me.lstStyles.Items.Add(File.Name, Mid(File.Name, 8))
 
             item.Appearance.Image = StyleManager.GetTortenixImage(System.IO.Path.GetFileNameWithoutExtension(File.FullName))
-            If Common.CurrenttblUser.Theme = File.Name Then Me.lstStyles.SelectedItems.Add(item)
+            If Common.CurrenttblUser.Theme = File.Name OrElse Common.CurrenttblUser.Theme = Mid(File.Name, 9, File.Name.IndexOf(".") - 8) Then Me.lstStyles.SelectedItems.Add(item)
         Next
 
         ' Only the Show button is set. When the value is false, the Hide button keeps its designer
@@ -53,10 +53,12 @@ Public Class frmPreferences
     End Sub
 
     Private Sub BackgroundWorker1_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
-        Infragistics.Win.AppStyling.StyleManager.Load(Application.StartupPath & "\Styles\" & Me.lstStyles.SelectedItems(0).Key)
-        ' Mid is 1-based and IndexOf 0-based, so this takes from the eighth character up to the
-        ' dot. Example: "ABCDEFGBlue.isl" has its dot at index 11, giving length 4 and "Blue".
-        NewTheme = Mid(Me.lstStyles.SelectedItems(0).Key, 8, Me.lstStyles.SelectedItems(0).Key.IndexOf(".") - 7)
+        Dim styleKey As String = CStr(e.Argument)
+        Infragistics.Win.AppStyling.StyleManager.Load(Application.StartupPath & "\Styles\" & styleKey)
+        ' Mid is 1-based and IndexOf 0-based, so this takes from the ninth character up to the
+        ' dot. Example: "TortenixBlue.isl" has its dot at index 12, giving length 4 and "Blue",
+        ' the name the console loads as "Tortenix" & Theme & ".isl".
+        NewTheme = Mid(styleKey, 9, styleKey.IndexOf(".") - 8)
     End Sub
     ''' <summary>
     ''' Raised on the thread that started the worker, so the console and open forms are updated here
@@ -90,6 +92,7 @@ Public Class frmPreferences
 
             End Using
         Catch ex As Exception
+            CoreFunctions.ShowMessage("Your settings could not be saved - " & ex.Message, "Change Style")
         End Try
 
     End Sub
@@ -108,10 +111,10 @@ Public Class frmPreferences
             ' DoWork reads the first selected item, so the worker starts only when a style is
             ' selected and it differs from the stored theme.
             If Me.lstStyles.SelectedItems.Count > 0 Then
-                If Common.CurrenttblUser.Theme <> Me.lstStyles.SelectedItems(0).Key Then
+                If Common.CurrenttblUser.Theme <> Me.lstStyles.SelectedItems(0).Key AndAlso Common.CurrenttblUser.Theme <> Mid(Me.lstStyles.SelectedItems(0).Key, 9, Me.lstStyles.SelectedItems(0).Key.IndexOf(".") - 8) Then
                     Me.LoadingCircleActive = True
                     Me.RecordStatusText = "Loading selected colours - Please wait..........."
-                    BackgroundWorker1.RunWorkerAsync()
+                    BackgroundWorker1.RunWorkerAsync(Me.lstStyles.SelectedItems(0).Key)
                 End If
             End If
         End If
