@@ -131,7 +131,6 @@ Public Class frmPrintActivityAnalysis
                     MyBase.Show()
                     Me.chkShowDetail.Checked = True
                     Me.chkShowDetail.Enabled = False
-                    Me.cbxActivity.Value = lstValues(0)
                     Me.chkActivity.Checked = True
                     Me.cbxActivity.ReadOnly = True
                     Me.chkActivity.Enabled = False
@@ -139,6 +138,7 @@ Public Class frmPrintActivityAnalysis
                     ' activity list for that group.
                     Me.cbxActivityGroup.Value = lstValues(2)
                     Me.chkActivityGroup.Checked = True
+                    Me.cbxActivity.Value = lstValues(0)
                     Me.cbxActivityGroup.ReadOnly = True
                     Me.chkActivityGroup.Enabled = False
                     Me.rdoCentre.Enabled = False
@@ -343,6 +343,10 @@ Public Class frmPrintActivityAnalysis
                 CoreFunctions.ShowErrorMessage("Please select an Activity Group", "Print Activity Analysis")
                 Exit Sub
             End If
+            If Me.chkShowDetail.Checked AndAlso Me.chkActivity.Checked AndAlso cbxActivity.Value Is Nothing Then
+                CoreFunctions.ShowErrorMessage("Please select an Activity", "Print Activity Analysis")
+                Exit Sub
+            End If
 
 
             ' This check runs only after all selection checks have passed.
@@ -450,6 +454,7 @@ Public Class frmPrintActivityAnalysis
     Private Sub chkShowDetail_CheckedChanged(sender As Object, e As EventArgs) Handles chkShowDetail.CheckedChanged
         If chkActivityGroup.Checked Then
             chkActivity.Visible = chkShowDetail.Checked
+            If chkShowDetail.Checked Then refreshActivity()
         Else
             chkActivity.Visible = False
         End If
