@@ -27,7 +27,11 @@ Public Class frmPrintActivityPlan
             curProvisionType = oProvisionType.GetProvisionType(cbxProvisionType.Value)
         End Using
 
-        ComboLookup.LookupYears(cbxPeriodYear)
+        If curProvisionType.PeriodType = "T" Then
+            ComboLookup.LookupPeriodYear(cbxPeriodYear, cbxProvisionType.Value)
+        Else
+            ComboLookup.LookupYears(cbxPeriodYear)
+        End If
 
         ' With a single provision type there is nothing to choose, so the combo and its label are
         ' hidden.
