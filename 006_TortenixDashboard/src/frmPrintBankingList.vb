@@ -22,16 +22,16 @@ Public Class frmPrintBankingList
         Reports.Clear()
 
         ' Returning after the clear leaves Reports empty, so nothing prints. Text of only spaces
-        ' passes this check.
-        If Me.txtPaySlipNo.Text = "" Then
+        ' fails this check.
+        If Me.txtPaySlipNo.Text.Trim() = "" Then
             Tortenix.CoreV4.CoreFunctions.ShowErrorMessage("Please Enter a Payslip Number", "Print Bank List")
             Return
         End If
 
         Dim rptPack As New Report(System.Reflection.Assembly.GetExecutingAssembly, "BankingList")
 
-        ' The text goes in exactly as typed, untrimmed.
-        rptPack.ReportSQLCommand.Parameters.AddWithValue("@PaySlipNo", Me.txtPaySlipNo.Text)
+        ' The text goes in trimmed of surrounding spaces.
+        rptPack.ReportSQLCommand.Parameters.AddWithValue("@PaySlipNo", Me.txtPaySlipNo.Text.Trim())
 
         rptPack.ReportSQLCommand.CommandText = "rptx_BankingList"
         rptPack.ReportSQLCommand.CommandType = CommandType.StoredProcedure
