@@ -32,7 +32,7 @@ Public Class frmPrintBase
         Set(ByVal value As Integer)
             ' m_ProgressMaximum only records values set through this property;
             ' ReportDocument_Progress writes the bar's maximum directly, so the two can differ.
-            If Me.m_ProgressMaximum <> value Then
+            If Me.m_ProgressMaximum <> value OrElse StatusBar.Panels(1).ProgressBarInfo.Maximum <> value Then
                 Me.m_ProgressMaximum = value
                 If Not Me.StatusBar.IsDisposed Then
                     StatusBar.Panels(1).ProgressBarInfo.Maximum = value
@@ -251,6 +251,7 @@ Public Class frmPrintBase
         Finally
             ' Runs on success, error or rethrow.
             tbPrintBase.Tools("Preview").SharedProps.Visible = True
+            Me.Cursor = Cursors.Default
         End Try
     End Sub
 
