@@ -89,9 +89,9 @@ Public Class frmPrintDebtorsBalances
                 Reflection.Assembly.GetExecutingAssembly(),
                 "DebtorsHeldWithTransactions")
             newReport.ReportSQLCommand.CommandText = "rptx_DebtorsHeldWithTransactions"
-            ' The date goes in as formatted text, and the title uses the same format, so the
+            ' The date goes in as a date value, and the title shows that same date, so the
             ' printed date matches the filter.
-            newReport.ReportSQLCommand.Parameters.AddWithValue("@FromDate", Format(dtpDateFrom.Value, "Medium Date"))
+            newReport.ReportSQLCommand.Parameters.AddWithValue("@FromDate", CDate(dtpDateFrom.Value).Date)
             newReport.RunTimeLocalFields.Add("__ReportTitle", "Debtors Stopped or on Hold with Transactions Since " & Format(dtpDateFrom.Value, "Medium Date"))
         End If
         ' Relies on one of the five branches having set newReport, one for each designer option.
