@@ -22,8 +22,8 @@ Public Class frmPrintIncomeAnalysis
         ' If funding is not in use, the charge category option is hidden, so ProcessReportObject
         ' keeps Group_FundingDsc collapsed unless the box was ticked before.
         If Not ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).UseFunding Then chkIncludeFunding.Visible = False
-        If ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).UseArea Then rdoArea.Visible = False
-        If ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).UseDepartment Then rdoDepartment.Visible = False
+        If Not ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).UseArea Then rdoArea.Visible = False
+        If Not ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).UseDepartment Then rdoDepartment.Visible = False
     End Sub
 
     ''' <summary>
