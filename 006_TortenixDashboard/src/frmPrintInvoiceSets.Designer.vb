@@ -51,7 +51,7 @@ Partial Class frmPrintInvoiceSets
         'lvSelectedInvoiceSets
         '
         Me.lvSelectedInvoiceSets.Location = New System.Drawing.Point(361, 67)
-        Me.lvSelectedInvoiceSets.MainColumn.DataType = GetType(Integer)
+        Me.lvSelectedInvoiceSets.MainColumn.DataType = GetType(String)
         Me.lvSelectedInvoiceSets.MainColumn.VisiblePositionInDetailsView = 0
         Me.lvSelectedInvoiceSets.MainColumn.Width = 278
         Me.lvSelectedInvoiceSets.Name = "lvSelectedInvoiceSets"
