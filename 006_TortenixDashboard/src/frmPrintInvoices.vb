@@ -186,7 +186,7 @@ Public Class frmPrintInvoices
 
         Else
             Select Case optAccountType.Value
-                Case "P"
+                Case "P", "O"
                     rpt = New Report(System.Reflection.Assembly.GetExecutingAssembly, "InvoicePupils", pupilCriteria)
                 Case "S"
                     rpt = New Report(System.Reflection.Assembly.GetExecutingAssembly, "InvoiceSchools", pupilCriteria)
@@ -232,7 +232,7 @@ Public Class frmPrintInvoices
     ''' ignores their values.
     ''' </summary>
     Private Sub rdoTest_CheckedChanged(sender As Object, e As EventArgs) Handles rdoTest.CheckedChanged
-        gbxReprintInvoicesNumberRange.Visible = Not rdoTest.Checked
+        gbxReprintInvoicesNumberRange.Visible = Not rdoTest.Checked AndAlso rdoReprintInvoices.Checked
         optDD.Visible = Not rdoTest.Checked
         chkPrintZeroValueInvoices.Visible = Not rdoTest.Checked
     End Sub
