@@ -405,7 +405,7 @@ Public Class frmPrintOverdueLetter
             Rep.ReportSQLCommand.Parameters.AddWithValue("@SchoolLetters", Me.rdoSchoolLetters.Checked)
             Rep.RunTimeLocalFields.Add("__ReportBusinessName", Common.curConfiguration.BusinessName)
             Rep.RunTimeLocalFields.Add("__ReportTitle", "Overdue Letter Warnings")
-            Rep.RunTimeLocalFields.Add("__ReportSubTitle", String.Format("Letter Date {0}", Format(Me.dtpLetterDate.Value.Date, "dd-MMM-yyyy")))
+            Rep.RunTimeLocalFields.Add("__ReportSubTitle", String.Format("Letter Date {0}", Format(ReportLetterDate, "dd-MMM-yyyy")))
             Me.Reports.Add(Rep)
 
             ' Teacher letters are added only alongside payer letters, and only when the finance
@@ -427,7 +427,7 @@ Public Class frmPrintOverdueLetter
                 Rep.RunTimeLocalFields.Add("__ReportBusinessTelNo", Common.curConfiguration.TelNo)
                 Rep.RunTimeLocalFields.Add("__ReportBusinessFaxNo", Common.curConfiguration.FaxNo)
                 Rep.RunTimeLocalFields.Add("__ReportBusinessEmail", Common.curConfiguration.EmailAddress)
-                Rep.RunTimeLocalFields.Add("__ReportLetterDate", Format(Me.dtpLetterDate.Value.Date, "dd-MMM-yyyy"))
+                Rep.RunTimeLocalFields.Add("__ReportLetterDate", Format(ReportLetterDate, "dd-MMM-yyyy"))
                 Me.Reports.Add(Rep)
             End If
 
