@@ -52,6 +52,8 @@ Public Class frmPrintPayClaimAdvice
         ' A ticked box with no teacher chosen stops here with an error and adds no report.
         If Me.chkTeacher.Checked AndAlso Me.cbxTeacher.Value Is Nothing Then
             CoreFunctions.ShowErrorMessage("Please select a teacher", "Print Pay Claim Advice")
+        ElseIf String.IsNullOrWhiteSpace(Me.cbxPayClaimDate.Text) Then
+            CoreFunctions.ShowErrorMessage("Please select a pay claim date", "Print Pay Claim Advice")
         Else
             Me.Reports.Clear()
             Dim rptTeachers As New Report(System.Reflection.Assembly.GetExecutingAssembly, "PayClaimAdvice")
