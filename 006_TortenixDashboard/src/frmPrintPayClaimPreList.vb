@@ -43,6 +43,7 @@ Public Class frmPrintPayClaimPreList
 
         ' Cleared first so each print holds exactly one report.
         Me.Reports.Clear()
+        If Me.cbxPayClaimDate.Value Is Nothing Then Exit Sub
         Dim rptTeachers As Report
         If Me.rdoSummary.Checked Then
             rptTeachers = New Report(System.Reflection.Assembly.GetExecutingAssembly, "PayClaimPreListSummary")
@@ -54,6 +55,7 @@ Public Class frmPrintPayClaimPreList
         rptTeachers.RunTimeLocalFields.Add("__ReportBusinessName", Common.curConfiguration.BusinessName)
         rptTeachers.ReportSQLCommand.CommandText = "rptx_PayClaimPreList"
         rptTeachers.ReportSQLCommand.CommandType = CommandType.StoredProcedure
+        rptTeachers.ReportSQLCommand.Parameters.AddWithValue("@PayClaimDate", CDate(Me.cbxPayClaimDate.Text).Date)
         Me.Reports.Add(rptTeachers)
     End Sub
 End Class
