@@ -369,6 +369,7 @@ Public Class frmPrintPupilRegister
 
         Else
             cbxCentre.Visible = False
+            chkActivityPlan.Checked = False
             chkActivityPlan.Visible = False
 
         End If
@@ -465,8 +466,9 @@ Public Class frmPrintPupilRegister
     Protected Overrides Sub DefineReports()
 
         ' The checks run in this order and show only the first failure. A venue is required only
-        ' when its radio and its tick box are both set.
-        If rdoCentre.Checked AndAlso chkCentre.Checked AndAlso cbxCentre.Value Is Nothing Then
+        ' when its radio and its tick box are both set (or, for the centre lists whose radios
+        ' Display hides, the tick box alone).
+        If (rdoCentre.Checked OrElse m_ReportName = ReportNameEnum.PupilListByCentre OrElse m_ReportName = ReportNameEnum.PupilListByPupilSchool) AndAlso chkCentre.Checked AndAlso cbxCentre.Value Is Nothing Then
             CoreV4.CoreFunctions.ShowErrorMessage("Please select a centre", Me.Text)
         ElseIf rdoSchool.Checked AndAlso chkSchool.Checked AndAlso cbxSchool.Value Is Nothing Then
             CoreV4.CoreFunctions.ShowErrorMessage("Please select a school", Me.Text)
