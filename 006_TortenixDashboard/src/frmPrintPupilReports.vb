@@ -77,7 +77,7 @@ Public Class frmPrintPupilReports
         Report.RunTimeLocalFields.Add("__ReportBusinessAddress", Tortenix.CoreV4.Common.curConfiguration.GetBusinessAddress)
         Report.RunTimeLocalFields.Add("__ReportTelNo", Tortenix.CoreV4.Common.curConfiguration.TelNo)
         Report.RunTimeLocalFields.Add("__ReportBusinessEmail", Tortenix.CoreV4.Common.curConfiguration.EmailAddress)
-        Report.RunTimeLocalFields.Add("__ReportTitle", "Invoice")
+        Report.RunTimeLocalFields.Add("__ReportTitle", "Pupil Report")
         Report.RunTimeLocalFields.Add("__ReportBusinessAddressSingleLine", Tortenix.CoreV4.Common.curConfiguration.GetBusinessAddressSingleLine(True))
         Report.RunTimeLocalFields.Add("__ReportPrintDate", Now.Date)
 
