@@ -70,14 +70,22 @@ Public Class frmPrintResourceBarCodeLabels
                                 ' Only the first and last parts bound the range, so "5-10" adds 5
                                 ' to 10; a descending range such as "10-5" adds nothing.
                                 Dim dashbarcodes As Array = barcode.Split("-"c)
-                                Dim first As Integer = Integer.Parse(dashbarcodes(0))
-                                Dim last As Integer = Integer.Parse(dashbarcodes(dashbarcodes.Length - 1))
+                                Dim first As Integer
+                                Dim last As Integer
+                                If Not Integer.TryParse(CStr(dashbarcodes(0)), first) OrElse Not Integer.TryParse(CStr(dashbarcodes(dashbarcodes.Length - 1)), last) Then
+                                    Tortenix.CoreV4.CoreFunctions.ShowMessage("Please make sure each barcode number is within the allowed range", "Format issue")
+                                    Exit Sub
+                                End If
 
                                 For i As Integer = first To last
                                     ds.Tables(0).Rows.Add(i.ToString())
                                 Next
                             Else
-                                Dim Nbarcode As Integer = Integer.Parse(barcode)
+                                Dim Nbarcode As Integer
+                                If Not Integer.TryParse(barcode, Nbarcode) Then
+                                    Tortenix.CoreV4.CoreFunctions.ShowMessage("Please make sure each barcode number is within the allowed range", "Format issue")
+                                    Exit Sub
+                                End If
                                 ds.Tables(0).Rows.Add(Nbarcode.ToString())
                             End If
                         Else
