@@ -49,9 +49,9 @@ Public Class frmPrintResourceStock
         Reports.Clear()
         Dim rptReport As Report
 
-        ' Grouping by location picks the layout ahead of the status, but the command and
-        ' parameters below still follow the chosen status.
-        If chkByLocation.Checked Then
+        ' Grouping by location picks the layout ahead of the status, except for the repair report;
+        ' the command and parameters below still follow the chosen status.
+        If chkByLocation.Checked AndAlso Not rdoResourcesbeingrepaired.Checked Then
             rptReport = New Report(System.Reflection.Assembly.GetExecutingAssembly, "ResourceStockByLocation")
         Else
             If rdoResourcesbeingrepaired.Checked = True Then
@@ -159,7 +159,7 @@ Public Class frmPrintResourceStock
 
     ''' <summary>
     ''' When the repair option is chosen again, the repairer combo follows its checkbox. Grouping by
-    ''' location is hidden only while repairs are shown.
+    ''' location is hidden while repairs are shown, and stays hidden when resource locations are off.
     ''' </summary>
     Private Sub rdoResourcesbeingrepaired_CheckedChanged(sender As Object, e As EventArgs) Handles rdoResourcesbeingrepaired.CheckedChanged
         If rdoResourcesbeingrepaired.Checked Then
@@ -173,7 +173,7 @@ Public Class frmPrintResourceStock
         Else
             cbxRepairer.Visible = False
             chkRepairer.Visible = False
-            gbxGroupBy.Visible = True
+            gbxGroupBy.Visible = ParameterEducation.tblParameterEducation(Tortenix.CoreV4.Common.ConnectionKey).UseResourceLocation
         End If
     End Sub
 
