@@ -59,6 +59,8 @@ Public Class frmPrintTeacherAbsence
         End If
     End Sub
     Private Sub chkTeacherDetail_CheckCHanged(sender As Object, e As EventArgs) Handles chkTeacherDetail.CheckedChanged
+        ' A teacher locked from a record card stays selected for the detailed report too.
+        If Not Me.chkTeacher.Enabled Then Exit Sub
         If chkTeacherDetail.Checked Then
             chkTeacher.Checked = False
             chkTeacher.Visible = True
