@@ -24,6 +24,7 @@ Public Class frmPrintTeacherPupilAnalysis
 
       ' The delegate fills aryParameters, and its first entry is used as the teacher ID. The
       ' teacher is then locked so the report stays tied to the record card.
+      optReportType.Value = "R"
       cbxTeacher.Value = aryParameters(0)
       chkTeacher.Checked = True
       cbxTeacher.ReadOnly = True
@@ -135,7 +136,7 @@ Public Class frmPrintTeacherPupilAnalysis
     If optReportType.Value = "A" Then
       gbxActivityType.Visible = False
     Else
-      gbxActivityType.Visible = True
+      gbxActivityType.Visible = ParameterEducation.tblParameterEducation(ConnectionKey).UseActivityGroups
     End If
 
   End Sub
