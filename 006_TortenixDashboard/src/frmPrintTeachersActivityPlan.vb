@@ -136,6 +136,7 @@ Public Class frmPrintTeachersActivityPlan
     ' the flag instead of adjusting again.
     m_WeekStartChanged = True
     dtpWeekStart.Value = newValue
+    m_WeekStartChanged = False
   End Sub
 
 #End Region
