@@ -70,11 +70,11 @@ Public Class frmPrintUnscheduledRequirement
 
 
                     Me.Show()
+                    Me.rdoGroup.Checked = True
                     cbxGroup.Value = Parameters.Item(0)
                     chkGroup.Checked = True
                     cbxGroup.ReadOnly = True
                     chkGroup.Enabled = False
-                    Me.rdoGroup.Checked = True
                     Me.rdoGroup.Enabled = False
                     Me.rdoCentre.Visible = False
                     Me.rdoSchool.Visible = False
