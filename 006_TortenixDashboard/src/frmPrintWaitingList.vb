@@ -108,6 +108,10 @@ Public Class frmPrintWaitingList
             CoreV4.CoreFunctions.ShowErrorMessage("Please select an activity", "Print Waiting List")
             Exit Sub
         End If
+        If chkActivityGroup.Checked AndAlso cbxActivityGroup.Value Is Nothing Then
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select an activity group", "Print Waiting List")
+            Exit Sub
+        End If
         If chkActivityRate.Checked AndAlso cbxActivityRate.Value Is Nothing Then
             CoreV4.CoreFunctions.ShowErrorMessage("Please select a charge", "Print Waiting List")
             Exit Sub
