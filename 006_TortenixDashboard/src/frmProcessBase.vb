@@ -210,6 +210,7 @@ Public Class frmProcessBase
                         ' B".
                         Sb.Remove(Sb.Length - 2, 2)
                     End If
+                    Me.StatusText = Sb.ToString()
 
 
                     ' Built per run before StartProcess so overrides can read the current user and
@@ -246,7 +247,7 @@ Public Class frmProcessBase
     Function getRibbonTab(ByVal key As String) As Infragistics.Win.UltraWinToolbars.RibbonTab
         ' Shows an error and returns Nothing for an unknown key, so callers must check for
         ' Nothing.
-        If tbProcessBase.Ribbon.Tabs(key) IsNot Nothing Then
+        If tbProcessBase.Ribbon.Tabs.Exists(key) Then
             Return tbProcessBase.Ribbon.Tabs(key)
         Else
             CoreFunctions.ShowErrorMessage("GetRibbonTab - Tab " + key + " is not a member of this form", "GetRibbonTab")
