@@ -129,14 +129,14 @@ Public Class frmProspectus
 
         If chkActivityRate3.Checked AndAlso
                 ((cbxActivityRate3.Value = cbxActivityRate1.Value) OrElse
-                (cbxActivityRate3.Value = cbxActivityRate2.Value)) Then
+                (chkActivityRate2.Checked AndAlso (cbxActivityRate3.Value = cbxActivityRate2.Value))) Then
             CoreFunctions.ShowErrorMessage("Charge 3 cannot be the same as Charge 1 or 2.", "Prospectus")
             Return False
         End If
 
         If chkActivityRate4.Checked AndAlso
-                (((cbxActivityRate4.Value = cbxActivityRate1.Value) OrElse (cbxActivityRate4.Value = cbxActivityRate2.Value)) OrElse
-                (cbxActivityRate4.Value = cbxActivityRate3.Value)) Then
+                (((cbxActivityRate4.Value = cbxActivityRate1.Value) OrElse (chkActivityRate2.Checked AndAlso (cbxActivityRate4.Value = cbxActivityRate2.Value))) OrElse
+                (chkActivityRate3.Checked AndAlso (cbxActivityRate4.Value = cbxActivityRate3.Value))) Then
             CoreFunctions.ShowErrorMessage("Charge 4 cannot be the same as Charge 1, 2 or 3.", "Prospectus")
             Return False
         End If
