@@ -362,15 +362,15 @@ Partial Public Class frmPupil
                             LastDate = Nothing
 
                             For Each school In tblPupil.tblPupilSchools
-                                If (LastDate = Nothing AndAlso school.StartDate > notLast.StartDate) OrElse (school.StartDate > notLast.StartDate AndAlso notLast.StartDate < LastDate) Then
-                                    LastDate = notLast.StartDate
+                                If (LastDate = Nothing AndAlso school.StartDate > notLast.StartDate) OrElse (school.StartDate > notLast.StartDate AndAlso school.StartDate < LastDate) Then
+                                    LastDate = school.StartDate
                                     tblPupilSchool = school
                                 End If
                             Next
 
                             ' Only enrolments that already carry an end date are rewritten; an
                             ' open-ended one keeps no end date.
-                            If Not notLast.EndDate Is Nothing Then
+                            If Not notLast.EndDate Is Nothing AndAlso Not tblPupilSchool Is Nothing Then
                                 ' Each end date becomes the day before the chosen school's start
                                 ' date. A start on the 10th gives an end on the 9th, and a start
                                 ' on the 1st rolls back to the last day of the previous month.
@@ -417,7 +417,7 @@ Partial Public Class frmPupil
                     Return True
                 ElseIf TortenixExam1.RibbonToolClick(e) Then
                     Return True
-                ElseIf TortenixPupilGroup1.RibbonToolClick(e) Then
+                ElseIf TortenixPupilGroup2.RibbonToolClick(e) Then
                     Return True
                 ElseIf TortenixPupilSubscription2.RibbonToolClick(e) Then
                     Return True
