@@ -411,7 +411,7 @@ Partial Public Class frmPupilActivityPlan
     End Sub
 
     Private Sub cbxTeacher_RowSelected(sender As Object, e As Infragistics.Win.UltraWinGrid.RowSelectedEventArgs) Handles cbxTeacher.RowSelected
-        If Not Me.cbxTeacher.Value Is Nothing Then
+        If Not Me.cbxTeacher.Value Is Nothing AndAlso Not dgProvision.ActiveRow Is Nothing Then
             Dim dr As UltraGridRow
             For Each dr In dgProvision.DisplayLayout.Bands("tblProvision").GetRowEnumerator(GridRowType.DataRow)
                 ' The teacher is copied only to rows that start later than the active row.
@@ -495,6 +495,7 @@ Partial Public Class frmPupilActivityPlan
         ' The end-date calculation from the session count applies only when daily is chosen.
         Me.rdoWeekly.Checked = True
 
+        RemoveHandler Me.cbxProvisionType.ValueChanged, AddressOf cbxProvisionType_ValueChanged
         AddHandler Me.cbxProvisionType.ValueChanged, AddressOf cbxProvisionType_ValueChanged
 
         CreateProvisionsForEachTerm()
@@ -543,6 +544,10 @@ Partial Public Class frmPupilActivityPlan
         newProvision.ProvisionDsc = "Single Provision"
         newProvision.ActivityPlan = Me.m_tblActivityPlan.ActivityPlan
 
+        Me.m_tblActivityPlan.tblProvisions.Add(newProvision)
+        bsProvision.DataSource = Me.m_tblActivityPlan.tblProvisions
+        Me.dgProvision.DataSource = bsProvision
+
         Dim NoOfSessions As Integer = Me.m_tblProvisionType.DefaultSessions
         'set the first provision NoOfSessions and end date
         For Each dr As UltraGridRow In dgProvision.Rows
@@ -553,10 +558,6 @@ Partial Public Class frmPupilActivityPlan
                 dr.Cells("SessionDuration").Value = Me.m_tblProvisionType.DefaultDuration
             End If
         Next
-
-        Me.m_tblActivityPlan.tblProvisions.Add(newProvision)
-        bsProvision.DataSource = Me.m_tblActivityPlan.tblProvisions
-        Me.dgProvision.DataSource = bsProvision
     End Sub
 
 #End Region
