@@ -64,7 +64,7 @@ Partial Public Class frmPupilActivityPlan
                 Else
                     ' A provision with no default in m_htDefaultSessions reads as 0, so the count
                     ' falls back to whole weeks between the dates. For example, 28 days gives 4.
-                    row.Cells("NoOfSessions").Value = DateDiff(DateInterval.Day, CDate(row.Cells("StartDate").Value), CDate(row.Cells("EndDate").Value)) / 7
+                    row.Cells("NoOfSessions").Value = DateDiff(DateInterval.Day, CDate(row.Cells("StartDate").Value), CDate(row.Cells("EndDate").Value)) \ 7
                 End If
 
             End If
@@ -72,7 +72,7 @@ Partial Public Class frmPupilActivityPlan
             If rdoBiWeekly.Checked = True Then
                 ' Fortnightly counts always come from the dates, never from the provision default.
                 ' For example, 28 days gives 2.
-                row.Cells("NoOfSessions").Value = DateDiff(DateInterval.Day, CDate(row.Cells("StartDate").Value), CDate(row.Cells("EndDate").Value)) / 14
+                row.Cells("NoOfSessions").Value = DateDiff(DateInterval.Day, CDate(row.Cells("StartDate").Value), CDate(row.Cells("EndDate").Value)) \ 14
             End If
 
             If rdoMonthly.Checked = True Then
