@@ -220,7 +220,7 @@ Partial Public Class frmPupilApplication
             Next
 
             cbxProvision.SelectedRow = oProvisionRow
-            dtStartDate.Value = cbxProvision.SelectedRow.Cells("StartDate").Value
+            If cbxProvision.SelectedRow IsNot Nothing Then dtStartDate.Value = cbxProvision.SelectedRow.Cells("StartDate").Value
         Else
             Tortenix.CoreV4.ComboLookupBase.SetEmpty(cbxProvision)
         End If
