@@ -10,12 +10,13 @@ Partial Public Class frmPupilApplication
     Private Sub DisplayApplication()
         ' A null or empty rate gives a duration of 0 and leaves m_CreditBased at its previous
         ' value.
-        If cbxActivityRate.Value IsNot Nothing AndAlso CType(cbxActivityRate.Value, Guid) <> Guid.Empty Then
+        Dim mActivityRateValue As Object = If(Me.isNewApplication, cbxActivityRate.Value, CObj(m_tblPupilApplication.TuitionActivityRate))
+        If mActivityRateValue IsNot Nothing AndAlso CType(mActivityRateValue, Guid) <> Guid.Empty Then
             Dim mTblActivityRate As tblActivityRate
 
             'Load the duration of pupil session
             Using objActivityRate = New ActivityRate(Common.ConnectionKey)
-                mTblActivityRate = objActivityRate.GetActivityRate(cbxActivityRate.Value)
+                mTblActivityRate = objActivityRate.GetActivityRate(mActivityRateValue)
             End Using
             Me.m_CreditBased = mTblActivityRate.CreditBased
 
@@ -74,9 +75,9 @@ Partial Public Class frmPupilApplication
                             m_tblPupilApplication.StartDate.Year, m_tblPupilApplication.StartDate.Year - 1)
 
             Me.m_AcademicYearFromDate = New Date(StartYear, mParameterEducation.StartAcademicYearMonth, 1)
-            ' The year ends on the last day of the month before the start month. This needs
-            ' StartAcademicYearMonth to be 2 to 12, since month minus one must be a valid month.
-            Me.m_AcademicYearToDate = New Date(StartYear + 1, mParameterEducation.StartAcademicYearMonth - 1, Date.DaysInMonth(StartYear + 1, mParameterEducation.StartAcademicYearMonth - 1))
+            ' The year ends on the last day of the month before the start month, one year after
+            ' the start date.
+            Me.m_AcademicYearToDate = Me.m_AcademicYearFromDate.AddYears(1).AddDays(-1)
 
             chkReceiptRequired.Enabled = False
             optActivityPlan.Visible = False
@@ -97,7 +98,7 @@ Partial Public Class frmPupilApplication
             Else
                 txtPupilAddress.Text = ""
             End If
-            txtPupilAddress.Text = ""
+            If objPupil Is Nothing Then txtPupilAddress.Text = ""
 
             'Load the payer details
             Dim objDebtor As tblDebtor
@@ -117,8 +118,10 @@ Partial Public Class frmPupilApplication
                 txtPayerName.Text = ""
                 txtPayerAddress.Text = ""
             End If
-            txtPayerName.Text = ""
-            txtPayerAddress.Text = ""
+            If objDebtor Is Nothing Then
+                txtPayerName.Text = ""
+                txtPayerAddress.Text = ""
+            End If
 
             'Check if there is a receipt
             Dim objSlipLine As tblPayslipLine
@@ -307,7 +310,9 @@ Partial Public Class frmPupilApplication
         End If
 
         txtPaymentNotes.Text = m_tblPupilApplication.PaymentNotes
-        txtTotalCost.Text = Format(Me.m_tblPupilApplication.TuitionCost, "Currency")
+        If Me.isNewApplication Then
+            txtTotalCost.Text = Format(Me.m_tblPupilApplication.TuitionCost, "Currency")
+        End If
         txtTotalPaid.Text = Format(Me.m_tblPupilApplication.PaidWithApplication, "Currency")
 
         'Add the change handlers
