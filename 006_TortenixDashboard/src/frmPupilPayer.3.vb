@@ -54,11 +54,12 @@ Partial Public Class frmPupilPayer
                 If AddressChanged Then
                     If Me.optContactType.Value = "I" Then
                         Dim strBusName As String = "PupilPayerIndividual"
-                        Dim frmChangeAddress As frmChangeAddress = New frmChangeAddress()
+                        Using frmChangeAddress As frmChangeAddress = New frmChangeAddress()
                         If frmChangeAddress.Populate(formDisplayType.Dialog, tblDebtor.Debtor, strBusName, tblDebtor.tblContactByDebtor.LandLine1, _
                                                      tblDebtor.tblContactByDebtor.AddressLine1, tblDebtor.tblContactByDebtor.AddressLine2, tblDebtor.tblContactByDebtor.Town, tblDebtor.tblContactByDebtor.County, tblDebtor.tblContactByDebtor.PostCode) Then
                             frmChangeAddress.ShowDialog()
                         End If
+                        End Using
                     End If
                 End If
             End If
@@ -71,6 +72,7 @@ Partial Public Class frmPupilPayer
                 End If
             End If
 
+            Dim dtoNewDebtor As dtoDebtorLookup = Nothing
             If CurDisplayType = formDisplayType.RecordCard Then
                 If Not (tblDebtor.ChangeTracker.State = ObjectState.Deleted) Then
                     Dim dtoDebtor As dtoDebtorLookup
@@ -78,7 +80,7 @@ Partial Public Class frmPupilPayer
                         dtoDebtor = LKbm.Current
                     Else
                         dtoDebtor = New dtoDebtorLookup
-                        LKView.Add(dtoDebtor)
+                        dtoNewDebtor = dtoDebtor
                     End If
                     dtoDebtor.ID = tblDebtor.Debtor
                     dtoDebtor.ContactName = tblDebtor.tblContactByDebtor.ContactName
@@ -146,6 +148,10 @@ Partial Public Class frmPupilPayer
                     coDebtor.UpdateDebtor(UpdateContext, tblDebtor)
                 End If
             End Using
+            If dtoNewDebtor IsNot Nothing Then
+                dtoNewDebtor.ID = tblDebtor.Debtor
+                LKView.Add(dtoNewDebtor)
+            End If
         Catch ex As Exception
             CoreFunctions.ShowErrorMessage(ex.Message, "Updating Pupil Payer Error")
             Return False
@@ -161,7 +167,10 @@ Partial Public Class frmPupilPayer
         End If
 
         If PupilTuitionCreditLoaded Then
-            TortenixTuitionCredits1.UpdateOk()
+            If Not TortenixTuitionCredits1.UpdateOk() Then
+                Modified = True
+                Return False
+            End If
         End If
 
         ' Only correspondence errors are caught here. Exceptions from the other sections reach the
@@ -342,9 +351,9 @@ Partial Public Class frmPupilPayer
 
                 Me.dtpGAAppDate.Value = tblDebtor.GAApplicationDate
 
-                ' This tests the stored status, not the defaulted option value, so an empty status
-                ' ticks the box.
-                If tblDebtor.GAStatus = "N" Then
+                ' This tests the defaulted option value, so an empty status leaves the box
+                ' unticked.
+                If Me.optGA1Status.Value = "N" Then
                     Me.chkGAEnable.Checked = False
                 Else
                     Me.chkGAEnable.Checked = True
@@ -372,7 +381,6 @@ Partial Public Class frmPupilPayer
             ' Cleared after the address controls are filled, so a flag raised while populating
             ' does not reach UpdateOK.
             AddressChanged = False
-            ResumeMenu()
 
             ' Organisations get no Access tab.
             If Not tblDebtor.tblContactByDebtor.Individual Then
@@ -424,6 +432,7 @@ Partial Public Class frmPupilPayer
             ' Throw keeps the original stack trace. Finally still resumes layout.
             Throw
         Finally
+            ResumeMenu()
             ResumeLayout()
         End Try
 
