@@ -235,8 +235,8 @@ Partial Public Class frmPupilPayer
 
     ''' <summary>
     ''' Sets the three linked contact boxes. Button 0 shows an edit image when a contact is linked
-    ''' and a make-up image when none is. Button 1 is enabled when a contact is linked and disabled
-    ''' when none is.
+    ''' and a make-up image when none is. Button 1 is enabled when a contact is linked, unless an
+    ''' existing payer is in view mode, and disabled when none is.
     ''' </summary>
     Private Sub DisplayContactNameAndButton()
         If CurDisplayType = formDisplayType.View And Exists Then
@@ -253,7 +253,7 @@ Partial Public Class frmPupilPayer
             ' in " Ann Lee".
             txtPrimaryContact.Text = tblDebtor.tblContactByPrimaryContactID.Title & " " & tblDebtor.tblContactByPrimaryContactID.FirstName & " " & tblDebtor.tblContactByPrimaryContactID.LastName
             txtPrimaryContact.ButtonsRight(0).Appearance.Image = My.Resources.Edit16
-            txtPrimaryContact.ButtonsRight(1).Enabled = True
+            txtPrimaryContact.ButtonsRight(1).Enabled = Not (CurDisplayType = formDisplayType.View And Exists)
         Else
             txtPrimaryContact.Text = ""
             txtPrimaryContact.ButtonsRight(0).Appearance.Image = My.Resources.MakeUp16
@@ -263,7 +263,7 @@ Partial Public Class frmPupilPayer
         If tblDebtor.SecondaryContactID.HasValue Then
             txtSecondaryContact.Text = tblDebtor.tblContactBySecondaryContactID.Title & " " & tblDebtor.tblContactBySecondaryContactID.FirstName & " " & tblDebtor.tblContactBySecondaryContactID.LastName
             txtSecondaryContact.ButtonsRight(0).Appearance.Image = My.Resources.Edit16
-            txtSecondaryContact.ButtonsRight(1).Enabled = True
+            txtSecondaryContact.ButtonsRight(1).Enabled = Not (CurDisplayType = formDisplayType.View And Exists)
         Else
             txtSecondaryContact.Text = ""
             txtSecondaryContact.ButtonsRight(0).Appearance.Image = My.Resources.MakeUp16
@@ -273,7 +273,7 @@ Partial Public Class frmPupilPayer
         If tblDebtor.ThirdContactID.HasValue Then
             txtThirdContact.Text = tblDebtor.tblContactByThirdContactID.Title & " " & tblDebtor.tblContactByThirdContactID.FirstName & " " & tblDebtor.tblContactByThirdContactID.LastName
             txtThirdContact.ButtonsRight(0).Appearance.Image = My.Resources.Edit16
-            txtThirdContact.ButtonsRight(1).Enabled = True
+            txtThirdContact.ButtonsRight(1).Enabled = Not (CurDisplayType = formDisplayType.View And Exists)
         Else
             txtThirdContact.Text = ""
             txtThirdContact.ButtonsRight(0).Appearance.Image = My.Resources.MakeUp16
