@@ -137,6 +137,7 @@ Partial Public Class frmPupilPayer
               obj.StopTrackingAll
               tblDebtor.tblContactByPrimaryContactID = obj
               obj.StartTrackingAll
+              tblDebtor.StartTrackingAll
             Else
               CoreFunctions.ShowMessage("Primary Contact can not be the same as either Secondary Contact or Third Contact", "Debtor Contacts")
               ' Leaving here skips the redraw at the end, so the slot keeps its previous contact
@@ -153,6 +154,7 @@ Partial Public Class frmPupilPayer
               obj.StopTrackingAll
               tblDebtor.tblContactBySecondaryContactID = obj
               obj.StartTrackingAll
+              tblDebtor.StartTrackingAll
             Else
               CoreFunctions.ShowMessage("Secondary Contact can not be the same as either Primary Contact or Third Contact", "Debtor Contacts")
               Exit Sub
@@ -167,6 +169,7 @@ Partial Public Class frmPupilPayer
               obj.StopTrackingAll
               tblDebtor.tblContactByThirdContactID = obj
               obj.StartTrackingAll
+              tblDebtor.StartTrackingAll
             Else
               CoreFunctions.ShowMessage("Third Contact can not be the same as either Primary Contact or Secondary Contact", "Debtor Contacts")
               Exit Sub
