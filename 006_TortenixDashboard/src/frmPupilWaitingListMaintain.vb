@@ -124,8 +124,8 @@ Public Class frmPupilWaitingListMaintain
                 .Activity = CType(cbxActivity.Value, System.Guid)
                 .ActivityRate = CType(cbxActivityRate.Value, System.Guid)
                 .Debtor = m_Debtor
-                ' SearchCompleted changes m_Debtor but never m_PupilId, so the pupil saved is
-                ' always the one loaded by Display.
+                ' SearchCompleted updates m_PupilId when a different pupil is chosen, so the pupil
+                ' saved is the one shown on the form.
                 .PupilID = m_PupilId
 
                 .Subject = CType(cbxSubject.Value, System.Guid)
@@ -280,7 +280,9 @@ Public Class frmPupilWaitingListMaintain
             dtApplicationDate.Value = .ApplicationDate
             cbxCustomer.Value = .ContactID
             txtNotes.Text = .Notes
-            txtPayerName.Text = m_tblDebtorContact.Title & " " & m_tblDebtorContact.FirstName & " " & m_tblDebtorContact.LastName
+            If Not m_tblDebtorContact Is Nothing Then
+                txtPayerName.Text = m_tblDebtorContact.Title & " " & m_tblDebtorContact.FirstName & " " & m_tblDebtorContact.LastName
+            End If
             txtPupilName.Text = m_tblPupilContact.FirstName & " " & m_tblPupilContact.LastName
             If .Remission IsNot Nothing Then
                 chkRemission.Checked = True
@@ -382,6 +384,8 @@ Public Class frmPupilWaitingListMaintain
             ' A pupil result is expected to arrive with its payer, because PupilPayerLKItem is
             ' dereferenced here without a check.
             m_Debtor = PupilPayerLKItem.ID.Value
+
+            m_PupilId = PupilLKItem.ID.Value
 
             txtPupilName.Text = PupilLKItem.FirstName & " " & PupilLKItem.LastName
 
@@ -525,7 +529,7 @@ Public Class frmPupilWaitingListMaintain
         End If
 
         ' Check that they have specified the payer
-        If tblPupilWaitingList.Debtor = Nothing Then
+        If m_Debtor = Nothing Then
             CoreV4.CoreFunctions.ShowErrorMessage("You must specify a Payer in order to continue", "Payer Details")
             Return False
         End If
