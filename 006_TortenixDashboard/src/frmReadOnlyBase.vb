@@ -118,7 +118,7 @@ Public Class frmReadOnlyBase
     End Function
 
     Public Function getRibbonTab(ByVal key As String) As Infragistics.Win.UltraWinToolbars.RibbonTab
-        If Not tbReadOnlyBase.Ribbon.Tabs.Item(key) Is Nothing Then
+        If tbReadOnlyBase.Ribbon.Tabs.Exists(key) Then
             Return tbReadOnlyBase.Ribbon.Tabs(key)
         Else
             CoreV4.CoreFunctions.ShowErrorMessage("GetRibbonTab - Tab " & key & " is not a member of this form", "GetRibbonTab")
