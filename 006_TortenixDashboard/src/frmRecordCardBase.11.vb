@@ -48,7 +48,7 @@ Partial Public Class frmRecordCardBase
                     skey = "Word_" & CStr(LastMenuKey)
                     stbWord = New Infragistics.Win.UltraWinToolbars.ButtonTool(skey)
                     LastMenuKey += 1
-                    stbWord.SharedProps.Caption = (comInf.Description) & "Mail Merge "
+                    stbWord.SharedProps.Caption = (comInf.Description) & " Mail Merge"
                     m_htToolDynamicMenuItems.Add(skey, New DynamicMenuItem(DynamicMenuItem.DynamicMenuTypeEnum.CommunicationMailMergeSingle, comInf, ""))
                     stbWord.SharedProps.DisplayStyle = ToolDisplayStyle.ImageAndText
                     stbWord.SharedProps.AppearancesSmall.Appearance.Image = My.Resources.Word16
