@@ -27,13 +27,13 @@ Partial Public Class frmRecordCardBase
 		For Each ComInfo In ComInfoList
 			If ComInfo.MenuTypeSelection = CommunicationInfo.MenuTypeSelectionEnum.Text Or
 			 ComInfo.MenuTypeSelection = CommunicationInfo.MenuTypeSelectionEnum.Both Then
-				If ComInfo.EmailAddress <> "" Then intRecipientCount = intRecipientCount + 1
+				If ComInfo.SMSNo <> "" Then intRecipientCount = intRecipientCount + 1
 			End If
 		Next
 		For Each ComInfo In ComInfoList
 			If ComInfo.MenuTypeSelection = CommunicationInfo.MenuTypeSelectionEnum.Selection Or
 			 ComInfo.MenuTypeSelection = CommunicationInfo.MenuTypeSelectionEnum.Both Then
-				If ComInfo.EmailAddress <> "" Then intRecipientCount = intRecipientCount + 1
+				If ComInfo.SMSNo <> "" Then intRecipientCount = intRecipientCount + 1
 			End If
 		Next
 
@@ -374,6 +374,9 @@ Partial Public Class frmRecordCardBase
 				End If
 			Else
 				objContact = prop.GetValue(Me.RecordCardDTO, Nothing)
+			End If
+			If objContact Is Nothing Then
+				Return Nothing
 			End If
 			prop = objContact.GetType.GetProperty(fldName)
 			If prop Is Nothing Then
