@@ -96,6 +96,8 @@ Partial Public Class frmRecordCardBase
 
                             End If
                             tpm = tpmWord
+                        Case Else
+                            Continue For
                     End Select
 
 
