@@ -224,9 +224,9 @@ Partial Public Class frmRecordCardBase
             ' returned unchanged.
             Select Case m_FunctionKey
                 Case "PupilPayerIndividual"
-                    DefaultSearchCriteria = "where tblDebtor.Classification = 3"
+                    DefaultSearchCriteria = "where vwDebtor.Classification = 3"
                 Case "PupilPayerOrganisation"
-                    DefaultSearchCriteria = "where tblDebtor.Classification = 4"
+                    DefaultSearchCriteria = "where vwDebtor.Classification = 4"
                 Case "Parent"
                     ' This is a bitwise test on ContactCategory, so a row passes only when bit 64
                     ' is set. For example, 65 passes and 1 fails.
