@@ -152,7 +152,8 @@ Partial Public Class frmRecordCardBase
                 End If
             End If
         Catch ex As Exception
-
+            Me.ResumeLayout()
+            CoreFunctions.ShowErrorMessage(ex.Message, "SetMenu")
         End Try
     End Sub
     Sub UpdateMenus()
