@@ -187,7 +187,7 @@ Partial Public Class frmRecordCardBase
                         If Response = True Then
                             RecordCardDTO.SetArchive(True)
                             SyncLookupView(RecordCardDTO.RecordCardID)
-                            UpdateOK()
+                            If UpdateOK() Then
                             ' Archived records are removed from the lookup list just as deleted
                             ' ones are. A restored record stays in the list, and only its menus
                             ' are reset.
@@ -201,6 +201,7 @@ Partial Public Class frmRecordCardBase
                                 PopulateWithAuditEntry(formDisplayType.frmRecordCard, Guid.Empty)
                                 GetUserData()
                                 UpdateMenus()
+                            End If
                             End If
                         End If
                         Me.BringToFront()
@@ -323,6 +324,10 @@ Partial Public Class frmRecordCardBase
                                     cmdSingle.CommandType = CommandType.Text
                                     Dim obj As New SQLManager(ConnectionKey)
                                     dtSingle = obj.ExecuteSelectQuery(cmdSingle, strError)
+                                    If strError <> "" OrElse dtSingle Is Nothing OrElse dtSingle.Tables.Count = 0 OrElse dtSingle.Tables(0).Rows.Count = 0 Then
+                                        CoreFunctions.ShowErrorMessage(If(strError <> "", strError, "There is a problem performing this action"), "Email")
+                                        Exit Select
+                                    End If
                                     'Retrieve the Email Address to find and add the Recipent ID (if any)
 
                                     Dim pvRecipientID As Guid = Me.GetRecipientID(objMenuItem)
