@@ -62,9 +62,9 @@ Partial Class frmRecordCardBase
 
         For Each tblUserTab As Tortenix.DataObject.Models.tblUserTab In Me.tblUserTabList
 
-            ' Archived tabs are skipped entirely: no tab is created for them and their fields are
-            ' not updated.
-            If Not tblUserTab.Archive Then
+            ' Archived and deleted tabs are skipped entirely: no tab is created for them and their
+            ' fields are not updated.
+            If Not tblUserTab.Archive AndAlso tblUserTab.ChangeTracker.State <> Tortenix.DataObject.Models.ObjectState.Deleted Then
 
                 Dim newUserTab As Infragistics.Win.UltraWinTabControl.UltraTab
 
@@ -120,14 +120,15 @@ Partial Class frmRecordCardBase
                             Dim isAdded As Boolean = False
                             ' A field counts as moved when its control's page belongs to a tab
                             ' whose text and key both differ from the field's TabKey. A control
-                            ' outside any tab page counts as moved for any non-empty TabKey.
+                            ' outside any tab page counts as moved for any non-empty TabKey other
+                            ' than "(MainForm)".
                             If TypeOf UserFieldCtl.Parent Is Infragistics.Win.UltraWinTabControl.UltraTabPageControl Then
                                 If tblUserField_Search.tblUserTab.TabKey <> (DirectCast(UserFieldCtl.Parent, Infragistics.Win.UltraWinTabControl.UltraTabPageControl)).Tab.Text _
                                 And tblUserField_Search.tblUserTab.TabKey <> (DirectCast(UserFieldCtl.Parent, Infragistics.Win.UltraWinTabControl.UltraTabPageControl)).Tab.Key Then
                                     isAdded = True
                                 End If
                             Else
-                                If tblUserField_Search.tblUserTab.TabKey <> "" Then
+                                If tblUserField_Search.tblUserTab.TabKey <> "" And tblUserField_Search.tblUserTab.TabKey <> "(MainForm)" Then
                                     isAdded = True
                                 End If
                             End If
@@ -292,6 +293,7 @@ Partial Class frmRecordCardBase
                                         ' so the label stays Nothing for this case.
                                         If TypeOf UserFieldCtl Is Infragistics.Win.UltraWinEditors.UltraCheckEditor Then
                                             'Update Field
+                                            CType(UserFieldCtl, Infragistics.Win.UltraWinEditors.UltraCheckEditor).Text = tblUserField_Search.Label
                                             UserFieldCtl.Location = New System.Drawing.Point(tblUserField_Search.PositionLeft, tblUserField_Search.PositionTop)
                                             UserFieldCtl.Width = tblUserField_Search.Width
                                             UserFieldCtl.Height = tblUserField_Search.Height
@@ -568,7 +570,10 @@ Partial Class frmRecordCardBase
                             ' The label is placed so its right edge sits 2 px left of the field.
                             ' For example, a text width of 60 gives Left = PositionLeft - 70 and
                             ' Width 68.
-                            Dim labelText = CreateGraphics.MeasureString(tblUserField_Search.Label & ":", UserFieldLabelCtl.Font)
+                            Dim labelText As System.Drawing.SizeF
+                            Using g As System.Drawing.Graphics = CreateGraphics()
+                                labelText = g.MeasureString(tblUserField_Search.Label & ":", UserFieldLabelCtl.Font)
+                            End Using
                             UserFieldLabelCtl.Location = New System.Drawing.Point(CInt(tblUserField_Search.PositionLeft - labelText.Width - 10), tblUserField_Search.PositionTop)
                             UserFieldLabelCtl.Width = CInt(labelText.Width + 8)
                             UserFieldLabelCtl.Height = CInt(labelText.Height + 8)
@@ -614,6 +619,8 @@ Partial Class frmRecordCardBase
             RemoveHandler CType(ctl, Infragistics.Win.UltraWinEditors.UltraCheckEditor).CheckedChanged, AddressOf Me.FormDataChanged
         ElseIf TypeOf ctl Is Infragistics.Win.UltraWinEditors.UltraNumericEditor Then
             RemoveHandler CType(ctl, Infragistics.Win.UltraWinEditors.UltraNumericEditor).ValueChanged, AddressOf Me.FormDataChanged
+        ElseIf TypeOf ctl Is Infragistics.Win.UltraWinEditors.UltraComboEditor Then
+            RemoveHandler CType(ctl, Infragistics.Win.UltraWinEditors.UltraComboEditor).ValueChanged, AddressOf Me.FormDataChanged
         End If
 
     End Sub
