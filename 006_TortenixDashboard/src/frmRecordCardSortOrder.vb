@@ -197,6 +197,7 @@ Public Class frmRecordCardSortOrder
             Dim row2 As Infragistics.Win.UltraWinGrid.UltraGridRow
 
             rows = CType(e.Data.GetData(GetType(Infragistics.Win.UltraWinGrid.SelectedRowsCollection)), Infragistics.Win.UltraWinGrid.SelectedRowsCollection)
+            If rows Is Nothing Then Return
 
             rowEnumerator = rows.GetEnumerator
 
