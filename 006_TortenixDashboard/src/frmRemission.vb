@@ -110,6 +110,10 @@ Public Class frmRemission
 
         Try
 
+            Using remobj As New Remission(Common.ConnectionKey)
+                remobj.UpdateRemission(UpdateContext, tblRemission)
+            End Using
+
             ' In select mode, the lookup list is kept in step with the saved name. A new record is
             ' added to the list.
             If CurDisplayType = CoreV4.formDisplayType.frmDisplaySelect Then
@@ -139,10 +143,6 @@ Public Class frmRemission
                 End If
 
             End If
-
-            Using remobj As New Remission(Common.ConnectionKey)
-                remobj.UpdateRemission(UpdateContext, tblRemission)
-            End Using
 
             ' Cleared only once the update has succeeded, so a failed save leaves the form marked
             ' as changed.
