@@ -103,6 +103,7 @@ Partial Public Class frmResource
             dgRepairs.UpdateData()
             m_ModifiedCheckBeforeClose = True
             Me.Close()
+            m_ModifiedCheckBeforeClose = False
         End If
 
     End Sub
@@ -355,13 +356,14 @@ Partial Public Class frmResource
 
                     If RL.Count <> 0 Then
 
-                        ' Only the first match is compared. It warns only when that match has the
+                        ' Every match is compared. It warns only when a match has the
                         ' same resource type and is a different record, so a record never clashes
                         ' with itself.
-                        If RL(0).ResourceType = tblResource.ResourceType AndAlso RL(0).ID <> tblResource.ResourceID Then
+                        Dim RefDup As dtoResourceLookup = RL.Where(Function(O) O.ResourceType = tblResource.ResourceType AndAlso O.ID <> tblResource.ResourceID).FirstOrDefault
+                        If RefDup Is Nothing = False Then
 
                             ' Yes continues the save; No and Cancel both stop it.
-                            Select Case CoreFunctions.Prompt("The Resource reference you have entered has already been used for a " & RL(0).ResourceTypeDsc & " - Do you want to continue to save this record?", "Validate Resource", MessageBoxButtons.YesNoCancel)
+                            Select Case CoreFunctions.Prompt("The Resource reference you have entered has already been used for a " & RefDup.ResourceTypeDsc & " - Do you want to continue to save this record?", "Validate Resource", MessageBoxButtons.YesNoCancel)
                                 Case Windows.Forms.DialogResult.Cancel, Windows.Forms.DialogResult.No
                                     Return False
                             End Select
@@ -378,9 +380,10 @@ Partial Public Class frmResource
 
                     If RL.Count <> 0 Then
 
-                        If RL(0).ResourceType = tblResource.ResourceType AndAlso RL(0).ID <> tblResource.ResourceID Then
+                        Dim SerialDup As dtoResourceLookup = RL.Where(Function(O) O.ResourceType = tblResource.ResourceType AndAlso O.ID <> tblResource.ResourceID).FirstOrDefault
+                        If SerialDup Is Nothing = False Then
 
-                            Select Case CoreFunctions.Prompt("The Serial No you have entered has already been used for a " & RL(0).ResourceTypeDsc & " - Do you want to continue to save this record?", "Validate Resource", MessageBoxButtons.YesNoCancel)
+                            Select Case CoreFunctions.Prompt("The Serial No you have entered has already been used for a " & SerialDup.ResourceTypeDsc & " - Do you want to continue to save this record?", "Validate Resource", MessageBoxButtons.YesNoCancel)
                                 Case Windows.Forms.DialogResult.Cancel, Windows.Forms.DialogResult.No
                                     Return False
                             End Select
