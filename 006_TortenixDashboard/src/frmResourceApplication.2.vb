@@ -107,7 +107,8 @@ Partial Public Class frmResourceApplication
         lblCustomer.Visible = False
         cbxCustomer.Visible = False
 
-        If ParameterFinance.tblParameterFinance(Common.ConnectionKey).UseInvoiceSets Then
+        If ParameterFinance.tblParameterFinance(Common.ConnectionKey).UseInvoiceSets _
+                AndAlso ParameterFinance.tblParameterFinance(Common.ConnectionKey).CreateInvoiceWithApplication Then
             lblInvoiceSet.Visible = True
             cbxInvoiceSet.Visible = True
         End If
