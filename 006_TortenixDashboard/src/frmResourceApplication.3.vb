@@ -110,8 +110,10 @@ Partial Public Class frmResourceApplication
                     txtPayerAddress.Text = ""
                 End If
 
-                txtPayerName.Text = ""
-                txtPayerAddress.Text = ""
+                If swDebtor Is Nothing Then
+                    txtPayerName.Text = ""
+                    txtPayerAddress.Text = ""
+                End If
 
                 ' Get receipt details if activity has been paid for
                 If .ReceiptNo <> 0 Then
@@ -129,6 +131,7 @@ Partial Public Class frmResourceApplication
                     Else
                         ' Activity has been reversed
                         .ReceiptID = Nothing
+                        .ReceiptNo = 0
                         .ReceiptLineNo = 0
                     End If
                 End If
@@ -397,14 +400,15 @@ Partial Public Class frmResourceApplication
             If Not frReCalculatePending Then
                 m_ReCalculatePending = True
             End If
-            'Find which academic year the start date falls into (assume start month <= 9 !!)
-            Dim swYear As Short = IIf(dtStartDate.Value.Month >= 9, dtStartDate.Value.Year, dtStartDate.Value.Year - 1)
+            'Find which academic year the start date falls into, using the start month parameter
+            Dim swStartMonth As Integer = ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).StartAcademicYearMonth
+            Dim swYear As Short = IIf(dtStartDate.Value.Month >= swStartMonth, dtStartDate.Value.Year, dtStartDate.Value.Year - 1)
             'Use this year if not told otherwise
-            If m_AcademicYearFromDate <> New Date(swYear, 9, 1) Then
+            If m_AcademicYearFromDate <> New Date(swYear, swStartMonth, 1) Then
                 ' Both bounds are reset only when the year changes. Moving the date within the
                 ' same year leaves them as they were.
-                m_AcademicYearFromDate = New Date(swYear, 9, 1)
-                m_AcademicYearToDate = New Date(swYear + 1, 8, 31)
+                m_AcademicYearFromDate = New Date(swYear, swStartMonth, 1)
+                m_AcademicYearToDate = New Date(swYear, swStartMonth, 1).AddYears(1).AddDays(-1)
             End If
         Catch ex As Exception
             Throw
