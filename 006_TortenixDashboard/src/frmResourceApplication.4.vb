@@ -29,8 +29,8 @@ Partial Public Class frmResourceApplication
             .HireType = m_tblResourceApplication.CustomerType
 
             ' "P" is a pupil hire billed to the pupil. "S" and "C" go to the customer contact. "X"
-            ' records both the customer and the pupil. Any other code leaves IsHire and ContactID
-            ' at their defaults.
+            ' records both the customer and the pupil. Any other code leaves IsHire at its default,
+            ' and every code but "P" takes the customer contact (below).
             If .HireType = "P" Then
                 .IsHire = True
                 .ContactID = m_tblResourceApplication.PupilID
@@ -46,7 +46,7 @@ Partial Public Class frmResourceApplication
 
             .DateOfAgreement = m_tblResourceApplication.ApplicationDate
 
-            .ContactID = m_tblResourceApplication.CustomerContactID
+            If .HireType <> "P" Then .ContactID = m_tblResourceApplication.CustomerContactID
             .HireNotes = m_tblResourceApplication.Notes
             .Debtor = m_tblResourceApplication.Debtor
             .BillingType = m_tblResourceApplication.BillingType
@@ -448,10 +448,11 @@ Partial Public Class frmResourceApplication
             Using RDAL As New Tortenix.Dashboard.Remission(CoreV4.Common.ConnectionKey)
                 LocalRemission = RDAL.GetRemission(cbxHireRemission.Value)
             End Using
-            ' Only a percentage remission sets the amount here. Any other type leaves
-            ' m_RemissionAmt as it was.
+            ' A "P" remission is a percentage of the cost. Any other type is a fixed amount.
             If LocalRemission.RemissionType = "P" Then
                 m_RemissionAmt = LocalRemission.RemissionValue / 100 * m_HireCost
+            Else
+                m_RemissionAmt = LocalRemission.RemissionValue
             End If
         End If
         txtHireCost.Text = Format(m_HireCost, "Currency")
