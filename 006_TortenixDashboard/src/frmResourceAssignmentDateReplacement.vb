@@ -52,15 +52,15 @@ Public Class frmResourceAssignmentDateReplacement
 
             Dim _DaysToAdd As Integer = 1
 
-            If _DateProvided > Date.Today Then
+            If _DateProvided.Date >= Date.Today Then
                 _DaysToAdd = 0
                 _DefaultDate = _DateProvided
             End If
 
             ' The earliest allowed replacement is the day after the original hand-over, or the
-            ' hand-over day itself when that lies in the future. E.g. provided 3 March, today 10
+            ' hand-over day itself when that is today or later. E.g. provided 3 March, today 10
             ' March: minimum 4 March, default 10 March.
-            dtpReplaced.MinDate = _DateProvided.AddDays(_DaysToAdd)
+            dtpReplaced.MinDate = _DateProvided.Date.AddDays(_DaysToAdd)
 
         End If
 
