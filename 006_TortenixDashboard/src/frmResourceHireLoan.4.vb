@@ -296,7 +296,7 @@ Partial Public Class frmResourceHireLoan
                 ' Every assignment is compared with every other across all requirements, so
                 ' one resource used under two requirements is still checked. An assignment
                 ' paired with itself never matches, because each branch needs a strict date
-                ' comparison. If any compared date is Nothing, the comparison gives Nothing,
+                ' comparison or two separate assignments. If any compared date is Nothing, the comparison gives Nothing,
                 ' which If treats as false, so that branch is skipped.
                 For Each objAssignment In tblResourceHireLoan.tblResourceHireLoanRequirements.
                 SelectMany(Function(O) O.tblResourceHireLoanAssignments)
@@ -308,7 +308,7 @@ Partial Public Class frmResourceHireLoan
                         ' 10, and B is provided on day 5 and returned on day 20. With B outer
                         ' and A as the check, the second branch fires and reports an overlap
                         ' from day 5 to day 10. Two assignments with the same provided date
-                        ' match none of these branches.
+                        ' match the last branch.
                         If objAssignment.ResourceID = objCheckAssignment.ResourceID Then
                             ''From A back
                             If objCheckAssignment.DateProvided < objAssignment.DateProvided And objCheckAssignment.DateReturned Is Nothing Then
@@ -330,6 +330,9 @@ Partial Public Class frmResourceHireLoan
                                 Return False
                             ElseIf objCheckAssignment.DateProvided < objAssignment.DateProvided And objCheckAssignment.DateReturned > objAssignment.DateReturned Then
                                 CoreFunctions.ShowErrorMessage($"Currently assignments overlap from {objAssignment.DateProvided} to {objAssignment.DateReturned}, please resolve this issue before saving.", "ResourceHireLoan")
+                                Return False
+                            ElseIf objCheckAssignment IsNot objAssignment AndAlso objCheckAssignment.DateProvided = objAssignment.DateProvided Then
+                                CoreFunctions.ShowErrorMessage($"Currently assignments overlap from {objAssignment.DateProvided}, please resolve this issue before saving.", "ResourceHireLoan")
                                 Return False
                             End If
 
