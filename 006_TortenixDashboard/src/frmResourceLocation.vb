@@ -97,7 +97,7 @@ Public Class frmResourceLocation
         Try
 
             'update the records Value lookup table
-            If CurDisplayType = formDisplayType.Display_Edit AndAlso tblResourceLocation.ChangeTracker.State <> ObjectState.Modified Then
+            If CurDisplayType = formDisplayType.Display_Edit AndAlso tblResourceLocation.ChangeTracker.State <> ObjectState.Unchanged Then
 
                 Dim Lookup As dtoResourceLocationLookup
                 If Exists Then
