@@ -358,7 +358,7 @@ Partial Public Class frmSchool
         AddHandler cbxProvisionType.ValueChanged, Sub() FormDataChanged()
         AddHandler cboAllocatedHoursPlan.ValueChanged, Sub() FormDataChanged()
 
-        AddHandler txtAllocatedHours.Enter, Sub() FormDataChanged()
+        AddHandler txtAllocatedHours.TextChanged, Sub() FormDataChanged()
         AddHandler chkAllocatedHoursPlan.CheckedChanged, Sub() FormDataChanged()
 
         AddHandler rdoInternal.CheckedChanged, Sub() FormDataChanged()
