@@ -41,7 +41,7 @@ Partial Class frmSetNotes
         'txtNotes
         '
         Me.txtNotes.Location = New System.Drawing.Point(66, 29)
-        Me.txtNotes.MaxLength = 20
+        Me.txtNotes.MaxLength = 0
         Me.txtNotes.Multiline = True
         Me.txtNotes.Name = "txtNotes"
         Me.txtNotes.Size = New System.Drawing.Size(503, 246)
