@@ -282,7 +282,10 @@ Public Class frmSingleBase
                     If UpdateOK() Then Me.Close()
                 Case "Quit"
                     Me.ProcessTabKey(True)
-                    If RequestUpdate() Then Me.Close()
+                    If RequestUpdate() Then
+                        Modified = False
+                        Me.Close()
+                    End If
                 Case "Undo"
                     ClearForm()
 
