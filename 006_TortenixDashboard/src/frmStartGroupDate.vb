@@ -16,9 +16,9 @@ Public Class frmStartGroupDate
         dtpStartDate.Value = Now.Date
         Me.ShowDialog()
 
-        ' StartDate is written only on OK; after Cancel or closing the window the caller's value
+        ' StartDate is written only on OK with a date entered; otherwise the caller's value
         ' is left as it was.
-        If Me.DialogResult = DialogResult.OK Then
+        If Me.DialogResult = DialogResult.OK AndAlso Not IsNothing(dtpStartDate.Value) AndAlso Not IsDBNull(dtpStartDate.Value) Then
             StartDate = CDate(dtpStartDate.Value)
         End If
 
