@@ -119,7 +119,7 @@ Friend Class frmSubscriptionMember
             Return False
         End If
 
-        If txtPayerName.Tag Is Nothing Then
+        If pnlPayer.Visible AndAlso txtPayerName.Tag Is Nothing Then
             CoreFunctions.ShowErrorMessage("Please select the Payer", "Add Member")
             Return False
         End If
