@@ -102,6 +102,8 @@ Public Class frmSupportTicketAttachment
                     ' and Close applies to them.
                     bm.Save(ms, Imaging.ImageFormat.Jpeg)
                     Dim bytes As Byte() = ms.ToArray
+                    ms.Dispose()
+                    bm.Dispose()
                     localSupportTicketAttachment.Attachment = bytes
                     listOfSupportTicketAttachments.Add(localSupportTicketAttachment)
                     dgSupportTicketAttachments.DataBind()
@@ -255,6 +257,7 @@ Public Class frmSupportTicketAttachment
                             fs.Close()
 
                         Catch ex As Exception
+                            CoreV4.CoreFunctions.ShowErrorMessage("The attachment could not be saved: " & ex.Message, "Save Attachment")
                         Finally
                             If fs IsNot Nothing Then
                                 fs.Close()
@@ -264,6 +267,7 @@ Public Class frmSupportTicketAttachment
 
 
             Catch ex As Exception
+                CoreV4.CoreFunctions.ShowErrorMessage("The attachment could not be opened: " & ex.Message, "Show Attachment")
             End Try
 
         End If
