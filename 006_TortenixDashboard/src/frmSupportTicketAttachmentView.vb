@@ -27,7 +27,9 @@ Public Class frmSupportTicketAttachmentView
         Try
           tcMain.Tabs(0).Selected = True
           Dim ms As New IO.MemoryStream(Attachment)
-          TheImageOpened = New System.Drawing.Bitmap(ms)
+          Using TheStreamImage As New System.Drawing.Bitmap(ms)
+            TheImageOpened = New System.Drawing.Bitmap(TheStreamImage)
+          End Using
           ms.Close()
           Me.PicImage.Width = TheImageOpened.Width
           Me.PicImage.Height = TheImageOpened.Height
@@ -58,8 +60,12 @@ Public Class frmSupportTicketAttachmentView
           ' as UTF-8.
           If bom(0) = &HEF AndAlso bom(1) = &HBB AndAlso bom(2) = &HBF Then
             encoding = System.Text.Encoding.UTF8
-          ElseIf (bom(0) = &HFF AndAlso bom(1) = &HFE) OrElse (bom(0) = &HFE AndAlso bom(1) = &HFF) OrElse (bom(0) = 0 AndAlso bom(1) = 0 AndAlso bom(2) = &HFE AndAlso bom(3) = &HFF) Then
+          ElseIf bom(0) = &HFF AndAlso bom(1) = &HFE Then
             encoding = System.Text.Encoding.Unicode
+          ElseIf bom(0) = &HFE AndAlso bom(1) = &HFF Then
+            encoding = System.Text.Encoding.BigEndianUnicode
+          ElseIf bom(0) = 0 AndAlso bom(1) = 0 AndAlso bom(2) = &HFE AndAlso bom(3) = &HFF Then
+            encoding = New System.Text.UTF32Encoding(True, True)
           Else
             encoding = System.Text.Encoding.UTF8
           End If
@@ -117,6 +123,7 @@ Public Class frmSupportTicketAttachmentView
               f.Close()
 
             Catch ex As Exception
+              MessageBox.Show(ex.Message, "Save Attachment", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
               If f IsNot Nothing Then
                 f.Close()
@@ -182,7 +189,11 @@ Public Class frmSupportTicketAttachmentView
 
       PicImage.Width = TheResizedImage.Width
       PicImage.Height = TheResizedImage.Height
+      Dim ThePreviousImage As Image = PicImage.Image
       PicImage.Image = TheResizedImage
+      If ThePreviousImage IsNot Nothing AndAlso ThePreviousImage IsNot TheImageOpened Then
+        ThePreviousImage.Dispose()
+      End If
     End If
   End Sub
 
