@@ -76,7 +76,8 @@ Public Class frmSupportTicketMgr
             tbMain.Tools("ShowCurrentTickets").SharedProps.Enabled = True
             tbMain.Tools("ShowNotViewed").SharedProps.Enabled = True
         ElseIf ShowTickets = ShowTicketsEnum.ShowCurrent Then
-            Me.dgSupportTickets.DisplayLayout.Bands(0).ColumnFilters("TicketStatus").FilterConditions.Add(Infragistics.Win.UltraWinGrid.FilterComparisionOperator.NotEquals, "Closed")
+            Me.dgSupportTickets.DisplayLayout.Bands(0).ColumnFilters("TicketStatus").FilterConditions.Clear()
+            Me.dgSupportTickets.DisplayLayout.Bands(0).ColumnFilters("TicketStatus").FilterConditions.Add(Infragistics.Win.UltraWinGrid.FilterComparisionOperator.NotEquals, "C")
             Me.dgSupportTickets.DisplayLayout.RefreshFilters()
             tbMain.Tools("ShowAllTickets").SharedProps.Enabled = True
             tbMain.Tools("ShowCurrentTickets").SharedProps.Enabled = False
@@ -468,10 +469,16 @@ Public Class frmSupportTicketMgr
         Next
     End Sub
     ''' <summary>
-    ''' Adds the new ticket to the binding source without waiting for a fetch.
+    ''' Adds the new ticket to the grid's data without waiting for a fetch.
     ''' </summary>
     Private Sub SupportTicketCreated(ByVal supportTicket As dtoSupportTicket)
-        Me.SupportTicketBindingSource.Add(supportTicket)
+        If LocalListOfSupportTickets Is Nothing Then
+            Me.SupportTicketBindingSource.Add(supportTicket)
+        Else
+            LocalListOfSupportTickets.Add(supportTicket)
+            Me.dgSupportTickets.DataBind()
+            ApplyFilter()
+        End If
     End Sub
 
     Private Sub frmSupportTicketMgr_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
