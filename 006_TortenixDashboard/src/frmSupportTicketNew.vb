@@ -187,7 +187,7 @@ Public Class frmSupportTicketNew
                         Me.optPriority.Enabled = False
                     End If
 
-                    Me.Close()
+                    If Not UploadInProgress Then Me.Close()
                 Else
                     ShowMessage("Please enter information into every field.", "Missing Information")
                 End If
@@ -219,6 +219,17 @@ Public Class frmSupportTicketNew
     ''' listeners get the ticket with its number.
     ''' </summary>
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            UploadInProgress = False
+            StatusBar.Panels("StatusText").Text = ""
+            tbMain.Enabled = True
+            Me.rtbDetail.Enabled = True
+            Me.txtRaisedBy.Enabled = True
+            Me.txtIssueSummary.Enabled = True
+            Me.optPriority.Enabled = True
+            ShowErrorMessage("The support ticket could not be saved. " + e.Error.Message, "Save Support Ticket")
+            Exit Sub
+        End If
         m_supportTicket.Ticket = m_Ticket
         RaiseEvent SupportTicketCreated(m_supportTicket)
         UploadInProgress = False
