@@ -115,6 +115,7 @@ Public Class frmSupportTicketNewEvent
                 ' this form.
                 AddHandler modalSupportTicketAttachmentForm.AttachmentsAdded, AddressOf AttachmentsAdded
                 modalSupportTicketAttachmentForm.ShowDialog()
+                modalSupportTicketAttachmentForm.Dispose()
 
             Case "SaveAndClose"
 
@@ -186,6 +187,17 @@ Public Class frmSupportTicketNewEvent
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+
+        If e.Error IsNot Nothing Then
+            UploadInProgress = False
+            StatusBar.Panels("StatusText").Text = ""
+            Me.tbMain.Enabled = True
+            Me.rtbDetail.Enabled = True
+            Me.txtEmail.Enabled = True
+            Me.txtRaisedBy.Enabled = True
+            CoreFunctions.ShowErrorMessage(e.Error.Message, "Save Support Ticket Event")
+            Exit Sub
+        End If
 
         ' Any status other than "A" or "P" is reported to listeners as "S".
         If m_currentTicketStatus <> "A" AndAlso m_currentTicketStatus <> "P" Then
