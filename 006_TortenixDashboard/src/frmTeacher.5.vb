@@ -185,6 +185,7 @@ Partial Public Class frmTeacher
             .tblContact.AddressLine2 = Me.txtTeacherAddress.AddressLine2
             .tblContact.Town = Me.txtTeacherAddress.Town
             .tblContact.County = Me.txtTeacherAddress.County
+            .tblContact.Country = Me.txtTeacherAddress.Country
             .tblContact.PostCode = Me.txtTeacherAddress.PostCode
 
             .tblContact.Title = Me.txtTeacherName.Title
