@@ -439,13 +439,13 @@ Public Class frmTeacherTravel
 
                 ' This is the same list object, not a copy, so Sort reorders TeacherTravelList in
                 ' place and the grid shows the sorted order. The sort uses dtoTeacherTravel's
-                ' default comparer.
+                ' default comparer and runs on the form's thread, where the grid reads the list.
                 Dim SortedList As List(Of dtoTeacherTravel) = TeacherSummary.TeacherTravelList
-                SortedList.Sort()
+                Me.Invoke(Sub() SortedList.Sort())
                 For Each MemberActivity As dtoTeacherTravel In SortedList
 
                     'Exit Loop if abort requested
-                    If AbortRequested Then
+                    If AbortRequested OrElse bwBingMaps.CancellationPending Then
                         Exit For
                     End If
 
@@ -538,7 +538,9 @@ Public Class frmTeacherTravel
                             MemberActivity.TravelDistance = Math.Round(CType(responseRoute.ResourceSets(0).Resources(0), Route).TravelDistance * 0.621371192, 2)
                             MemberActivity.TravelTime = CType(CType(responseRoute.ResourceSets(0).Resources(0), Route).TravelDuration / 60, Integer)
 
-                            RouteList.Add(MemberActivity.DiaryUserID, responseRoute)  'This is for the map but doesn't work as it might need to be the full list
+                            SyncLock RouteList
+                                RouteList.Add(MemberActivity.DiaryUserID, responseRoute)  'This is for the map but doesn't work as it might need to be the full list
+                            End SyncLock
                             MemberActivity.Status = "Calculated."
 
                             ' The closing row added in Calculation is timed 23:59. Here it takes
@@ -597,6 +599,7 @@ Public Class frmTeacherTravel
         ' Distinct makes a teacher with a missing postcode or travel base reported once, not once
         ' per day.
         e.Result = listErrors.Distinct.ToList
+        If bwBingMaps.CancellationPending Then e.Cancel = True
 
     End Sub
 
@@ -612,6 +615,7 @@ Public Class frmTeacherTravel
 
         ' A cancelled run discards all requests and clears the totals and grid.
         If e.Cancelled Then
+            StopCircle()
             CalculationRequests.Clear()
             Me.lblDistance.Text = ""
             Me.lblTime.Text = ""
@@ -640,7 +644,7 @@ Public Class frmTeacherTravel
             End If
 
             'Get the list of errors
-            ListErrors = CType(e.Result, List(Of String))
+            If e.Error IsNot Nothing Then ListErrors = New List(Of String) From {e.Error.Message} Else ListErrors = CType(e.Result, List(Of String))
             If ListErrors.Count <> 0 Then
                 Dim message As New System.Text.StringBuilder
                 For Each row As String In ListErrors
@@ -654,6 +658,7 @@ Public Class frmTeacherTravel
         ' isProcessing must be cleared before Close, or FormClosing would cancel the close and
         ' prompt again.
         isProcessing = False
+        RefreshRequired = False
         If AbortRequested = True Then
             Me.Close()
         End If
@@ -668,9 +673,13 @@ Public Class frmTeacherTravel
             Case "TravelDistance"
                 Dim TeacherTravel As dtoTeacherTravel = e.Cell.Row.ListObject
                 'Check that the route exists
-                If RouteList.ContainsKey(TeacherTravel.DiaryUserID) Then
+                Dim SelectedRoute As BingResponse = Nothing
+                SyncLock RouteList
+                    RouteList.TryGetValue(TeacherTravel.DiaryUserID, SelectedRoute)
+                End SyncLock
+                If SelectedRoute IsNot Nothing Then
                     Dim fbm As New frmDisplayBingMap
-                    fbm.Display(TeacherTravel, RouteList(TeacherTravel.DiaryUserID))
+                    fbm.Display(TeacherTravel, SelectedRoute)
                 Else
                     CoreFunctions.ShowMessage("No Route Details Available", "No Route Details")
                 End If
