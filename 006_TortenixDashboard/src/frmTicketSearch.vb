@@ -36,9 +36,9 @@ Public Class frmTicketSearch
         Using PTS As New TortenixSupportTicket
             Select Case m_SearchType
                 Case SearchType.TicketNumber
-                    If IsNumeric(txtSearchText.Text) Then
-                        ' Only text that IsNumeric accepts reaches this conversion.
-                        Dim TicketNo As Integer = CType(txtSearchText.Text, Integer)
+                    Dim TicketNo As Integer
+                    If Integer.TryParse(txtSearchText.Text, TicketNo) Then
+                        ' Only text that parses as a whole Integer reaches this search.
                         SearchList = PTS.SearchTickets(Common.CurrentCustomer.CustomerNo, TicketNo, "", "")
                     Else
                         CoreFunctions.ShowErrorMessage("Please enter a valid Ticket Number", "Search For Ticket")
