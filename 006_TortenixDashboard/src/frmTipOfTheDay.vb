@@ -63,12 +63,13 @@ Public Class frmTipOfTheDay
         'to show (one for another product, for example).
 
         Dim [Continue] As Boolean = False
+        Dim Skipped As Integer = 0
 
         'Get the next tip in the sequence
 
         Dim dtrTOD As DataRow = Nothing
 
-        ' The loop ends only when a row fits this product or reading a row fails.
+        ' The loop ends when a row fits this product, every row has been skipped, or reading a row fails.
         Do Until [Continue] = True
 
             'Work out the next tip after the last one we saw
@@ -108,7 +109,10 @@ Public Class frmTipOfTheDay
 
                 Else
 
-                    'Different product - loop around again
+                    'Different product - loop around again, unless every row has now been skipped
+
+                    Skipped += 1
+                    If Skipped >= dsTips.Tables(0).Rows.Count() Then Exit Do
 
                 End If
 
