@@ -62,6 +62,9 @@ Public Class frmUpdateStatus
   Private FormActive As Boolean = False
   Private Sub DisplayForm()
     ' Clearing removes the designer's header labels, so row 0 is rebuilt below.
+    While TableLayoutPanel.Controls.Count > 0
+      TableLayoutPanel.Controls(0).Dispose()
+    End While
     TableLayoutPanel.Controls.Clear()
     TableLayoutPanel.SuspendLayout()
     TableLayoutPanel.AutoSize = True
@@ -74,7 +77,7 @@ Public Class frmUpdateStatus
     Dim AssemblyVersion As New Label With {.AutoSize = True, .Anchor = AnchorStyles.None, .Text = "Version"}
     TableLayoutPanel.Controls.Add(AssemblyVersion, 1, 0)
 
-    Dim ChunkSize As New Label With {.AutoSize = True, .Anchor = AnchorStyles.None}
+    Dim ChunkSize As New Label With {.AutoSize = True, .Anchor = AnchorStyles.None, .Text = "Chunk Size"}
     TableLayoutPanel.Controls.Add(ChunkSize, 2, 0)
 
     Dim ByteLength As New Label With {.AutoSize = True, .Anchor = AnchorStyles.None, .Text = "Length"}
@@ -106,11 +109,14 @@ Public Class frmUpdateStatus
       TableLayoutPanel.Controls.Add(Status, 5, f)
     Next
 
-    ' On the first activation FormActive is still False here, so these calls only rewrite the list
-    ' and the cells fill in on later updates.
+    ' On the first activation FormActive is still False here, so these calls only rewrite the list;
+    ' each row is then drawn directly, so its cells are filled at once.
+    Dim rowNo As Integer = 0
     For Each downloadItem In DownloadList
       updateProgress(downloadItem.AssemblyName, downloadItem.Progress, downloadItem.Chunk)
       updateStatus(downloadItem.AssemblyName, downloadItem.DownloadStatus)
+      rowNo += 1
+      If Not FormActive Then UpdateProgressOnForm(rowNo, downloadItem)
     Next
     TableLayoutPanel.ResumeLayout()
 
@@ -172,8 +178,7 @@ Public Class frmUpdateStatus
       ' is swallowed and the status cell is not set.
       CType(TableLayoutPanel.GetControlFromPosition(4, RowNo), ProgressBar).Value = DownloadItem.Progress
       CType(TableLayoutPanel.GetControlFromPosition(5, RowNo), Label).Text = DownloadItem.DownloadStatus
-      ' Rows above RowNo are rewritten from the list, covering rows the first DisplayForm left at
-      ' their defaults.
+      ' Rows above RowNo are rewritten from the list.
       If RefreshRequired Then
         Dim rowCounter As Integer
         For Each DownloadItem In DownloadList
@@ -209,10 +214,12 @@ Public Class frmUpdateStatus
 
   Private Sub frmUpdateStatus_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
     Try
-      ' Cancels every close and hides the form instead, so the instance and its list survive for
-      ' later Display calls.
-      e.Cancel = True
-      Me.Visible = False
+      ' Cancels closes other than application exit, shutdown or task manager and hides the form
+      ' instead, so the instance and its list survive for later Display calls.
+      If e.CloseReason <> CloseReason.ApplicationExitCall AndAlso e.CloseReason <> CloseReason.WindowsShutDown AndAlso e.CloseReason <> CloseReason.TaskManagerClosing Then
+        e.Cancel = True
+        Me.Visible = False
+      End If
     Catch ex As Exception
       'Ignore close issue.
     End Try
