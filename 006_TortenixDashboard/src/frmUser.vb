@@ -230,8 +230,10 @@ Partial Public Class frmUser
 
                 ' Moving the position away and back makes the current lookup entry be selected
                 ' again, so its newly written values are shown.
+                Dim LKpos As Integer = Me.LKbm.Position
                 Me.LKbm.Position = Me.LKbm.Position + 1
                 Me.LKbm.Position = Me.LKbm.Position - 1
+                Me.LKbm.Position = LKpos
             End If
 
             Using UserBusiness As New User(Common.ConnectionKey)
@@ -274,6 +276,11 @@ Partial Public Class frmUser
 
         Me.txtEmail.Text = tblUser.tblContact.Email
         Me.TortenixHTML1.Html = tblUser.EmailSignature
+        If tblUser.tblContact.Photo Is Nothing Then
+            Me.pbxPhoto.Image = Nothing
+        Else
+            Me.pbxPhoto.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(tblUser.tblContact.Photo))
+        End If
         Me.txtDBSCheckRef.Value = tblUser.tblContact.DBSCheckRef
         If tblUser.tblContact.DBSCheck.HasValue Then
             Me.dtpDBSCheck.Value = tblUser.tblContact.DBSCheck.Value
