@@ -295,8 +295,8 @@ Public Class frmUserField
 
     Private Sub frmUserField_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If Modified Then
-            ' The prompt offers Yes, No and Cancel. Only Yes saves; the close is not cancelled
-            ' here.
+            ' The prompt offers Yes, No and Cancel. Only Yes saves; Cancel keeps the form
+            ' open.
             Me.ProcessTabKey(True)
             Dim rsp = CoreFunctions.Prompt("Save Changes", "Save Changes", MessageBoxButtons.YesNoCancel)
             Select Case rsp
@@ -306,6 +306,8 @@ Public Class frmUserField
                         objBAL.UpdateUserTabs(m_UpdateContext, m_tblUserTabList)
                     End Using
                     RaiseEvent UpdateForm()
+                Case DialogResult.Cancel
+                    e.Cancel = True
             End Select
         End If
     End Sub
@@ -575,9 +577,10 @@ Public Class frmUserField
     Private Sub dgUserFields_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles dgUserFields.KeyDown
         Dim Grid As UltraGrid = sender
         Dim Cell As UltraGridCell = Grid.ActiveCell
-        Dim Column As UltraGridColumn = Cell.Column
+        Dim Column As UltraGridColumn = If(Cell Is Nothing, Nothing, Cell.Column)
 
         NumberEntered = True
+        If Cell Is Nothing Then Exit Sub
 
         Select Case Column.Key
             Case "PositionTop", "PositionLeft", "Width", "Height"
