@@ -57,6 +57,9 @@ Public Class frmWrongVersion
     ''' </summary>
     Private Sub frmWrongVersion_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
+        RemoveHandler TortenixUpdateInstance.UpdateComplete, AddressOf TortenixUpdate_UpdateComplete
+        RemoveHandler TortenixUpdateInstance.UpdateStatus, AddressOf TortenixUpdate_UpdateStatus
+
         If UpdateSucceeded Then
             DialogResult = Windows.Forms.DialogResult.OK
         Else
@@ -85,6 +88,8 @@ Public Class frmWrongVersion
             btnUpdate.Enabled = False
             btnRetry.Enabled = True
 
+            RemoveHandler TortenixUpdateInstance.UpdateComplete, AddressOf TortenixUpdate_UpdateComplete
+            RemoveHandler TortenixUpdateInstance.UpdateStatus, AddressOf TortenixUpdate_UpdateStatus
             AddHandler TortenixUpdateInstance.UpdateComplete, AddressOf TortenixUpdate_UpdateComplete
             AddHandler TortenixUpdateInstance.UpdateStatus, AddressOf TortenixUpdate_UpdateStatus
 
