@@ -93,14 +93,15 @@ Public Class frmZendevio
                         Exit For
                     End If
 
-                    ' Fields follow the header order and are written without quoting.
-                    sb.Append(sc.FirstName)
+                    ' Fields follow the header order. A field holding a comma, quote or line break
+                    ' is quoted; the rest are written as they are.
+                    sb.Append(CsvField(sc.FirstName))
                     sb.Append(",")
-                    sb.Append(sc.LastName)
+                    sb.Append(CsvField(sc.LastName))
                     sb.Append(",")
-                    sb.Append(sc.Email)
+                    sb.Append(CsvField(sc.Email))
                     sb.Append(",")
-                    sb.Append(sc.Gender)
+                    sb.Append(CsvField(sc.Gender))
                     sb.AppendLine("")
                 End If
 
@@ -122,5 +123,10 @@ Public Class frmZendevio
 
         ' Cancelling the dialog also returns True, with no file written.
         Return True
+    End Function
+
+    Private Shared Function CsvField(value As String) As String
+        If value Is Nothing OrElse value.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then Return value
+        Return """" & value.Replace("""", """""") & """"
     End Function
 End Class
