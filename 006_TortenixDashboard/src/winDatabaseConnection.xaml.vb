@@ -77,6 +77,7 @@ Public Class winDatabaseConnection
                 ' any message.
                 Dim ConnectionID As Integer = ValidateConnectionID(txtSQLConnectionID.Text)
                 If Not ConnectionID = 0 Then
+                    btnOK.IsEnabled = False
                     lblConnecting.Visibility = Windows.Visibility.Visible
                     pbConnecting.Visibility = Windows.Visibility.Visible
 
@@ -144,7 +145,7 @@ Public Class winDatabaseConnection
                     Exit Sub
                 End If
 
-                ' Only this branch disables OK, because registration can take minutes.
+                ' This branch disables OK, because registration can take minutes.
                 btnOK.IsEnabled = False
                 lblConnecting.Visibility = Windows.Visibility.Visible
                 pbConnecting.Visibility = Windows.Visibility.Visible
@@ -310,7 +311,11 @@ Public Class winDatabaseConnection
                         Dim UpdateContext As New UpdateContext(Nothing, "")
                         If Not upd.PopulateDatabase(UpdateContext).Successful Then
                             e.Result = New Exception("Connection Registration - Failed on Populating the database with preset Values")
+                            Exit Sub
                         End If
+                    Else
+                        e.Result = New Exception("Connection Registration - Failed on Registering the database")
+                        Exit Sub
                     End If
 
                 End Using
@@ -351,8 +356,11 @@ Public Class winDatabaseConnection
         Dim IsRadioButtonIsCheckedEnabled As Boolean = True
         lblConnecting.Visibility = Windows.Visibility.Collapsed
         pbConnecting.Visibility = Windows.Visibility.Collapsed
-        If TypeOf e.Result Is Exception Then
-            CoreFunctions.ShowErrorMessage(String.Format("Please contact Tortenix Support (support@vendor.example) - Database creation failed with error:{0}", DirectCast(e.Result, Exception).Message), "Cloud Registration")
+        btnOK.IsEnabled = True
+        txtCloudRegisterPleaseWait.Visibility = Windows.Visibility.Collapsed
+        If e.Error IsNot Nothing OrElse TypeOf e.Result Is Exception Then
+            Dim FailReason As Exception = If(e.Error, DirectCast(e.Result, Exception))
+            CoreFunctions.ShowErrorMessage(String.Format("Please contact Tortenix Support (support@vendor.example) - Database creation failed with error:{0}", FailReason.Message), "Cloud Registration")
         Else
             Dim NewConnection As Connection = CType(e.Result, Connection)
 
@@ -510,6 +518,7 @@ Public Class winDatabaseConnection
     End Sub
 
     Private Sub bwSQLConnect_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs)
+        btnOK.IsEnabled = True
         lblConnecting.Visibility = Windows.Visibility.Collapsed
         pbConnecting.Visibility = Windows.Visibility.Collapsed
         If TypeOf e.Result Is Exception Then
@@ -527,9 +536,9 @@ Public Class winDatabaseConnection
     'Return 0 if the connection ID is not numeric - otherwise return the working value
     Private Function ValidateConnectionID(ConnectionID As String) As Integer
         ' IsNumeric accepts decimals, and CType rounds them, so "12.7" gives 13. A value beyond
-        ' the Integer range, such as "99999999999", passes IsNumeric but throws an
-        ' OverflowException on conversion.
-        If IsNumeric(ConnectionID) Then
+        ' the Integer range, such as "99999999999", is reported as not in the correct
+        ' format.
+        If IsNumeric(ConnectionID) AndAlso CDbl(ConnectionID) >= Integer.MinValue AndAlso CDbl(ConnectionID) <= Integer.MaxValue Then
             Return CType(ConnectionID, Integer)
         Else
             CoreFunctions.ShowErrorMessage("The connection ID is not in the correct format", "Validate Connection ID")
@@ -573,8 +582,9 @@ Public Class winDatabaseConnection
         If tcDisplay.SelectedIndex = 1 Then
             If CoreFunctions.IsRunningOnTortenixMachine() Then
                 txtSQLServer.Text = "fileserver01.example"
-                ' Params(1) must be an integer or this throws. "42" becomes "Tortenix_0042".
-                txtSQLDatabase.Text = String.Format("Tortenix_{0:0000}", CType(Params(1), Integer))
+                ' The database is renamed only when Params(1) is an integer. "42" becomes "Tortenix_0042".
+                Dim DatabaseNo As Integer
+                If Integer.TryParse(Params(1), DatabaseNo) Then txtSQLDatabase.Text = String.Format("Tortenix_{0:0000}", DatabaseNo)
                 txtSQLLogin.Text = "tortenix"
             End If
         End If
