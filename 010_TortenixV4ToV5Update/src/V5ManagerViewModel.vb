@@ -268,6 +268,7 @@ Public Class V5ManagerViewModel
                                                              ProgressValue = ProgressValue + 1
                                                          End If
                                                          Interlocked.Decrement(DownloadsInProgressFileCnt)       'Reduce count of Resource Files being Downloaded
+                                                         client.Dispose()
                                                          If DownloadsInProgressFileCnt = 0 Then                 'If Last 
                                                              ProcessDownloads()                                     'Unzip and Process Response File
                                                          End If
@@ -311,6 +312,7 @@ Public Class V5ManagerViewModel
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Process Downloaded Files")
             RaiseEvent UpdateComplete(Me, New EventArgs())
+            Exit Sub
         End Try
 
         Try
@@ -348,6 +350,7 @@ Public Class V5ManagerViewModel
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Update Installation")
             RaiseEvent UpdateComplete(Me, New EventArgs())
+            Exit Sub
         End Try
 
         ProcessCompleted = True
@@ -414,7 +417,7 @@ Public Class V5ManagerViewModel
         Try
             storageAccount = CloudStorageAccount.Parse(AzureStorageConnectionString)
             cloudBlobClient = storageAccount.CreateCloudBlobClient()
-            cloudBlobContainer = cloudBlobClient.GetContainerReference("distributionproduction")
+            cloudBlobContainer = cloudBlobClient.GetContainerReference(If(DistributionType = DistributionTypeEnum.Staging, "distributionstaging", "distributionproduction"))
             blobBlob = cloudBlobContainer.GetBlockBlobReference("Manifest.xml")
 
             Dim Documents As String = ""
@@ -471,10 +474,10 @@ Public Class V5ManagerViewModel
 
                 If DownloadDistribution(DistributionLocation, Fname, DistributionType) = True Then
                     UpdatedFileList.Add(Fname)
+                    FilesDownloaded = FilesDownloaded + 1
                 Else
                     MessageBox.Show("Failed to Download " + Fname, "Check For Updates")
                 End If
-                FilesDownloaded = FilesDownloaded + 1
             Next
 
             Dim Fname2 As String = "SQLite.zip"
@@ -486,10 +489,10 @@ Public Class V5ManagerViewModel
 
             If DownloadDistribution(DistributionLocation, Fname2, DistributionType) = True Then
                 UpdatedFileList.Add(Fname2)
+                FilesDownloaded = FilesDownloaded + 1
             Else
                 MessageBox.Show("Failed to Download " + Fname2, "Check For Updates")
             End If
-            FilesDownloaded = FilesDownloaded + 1
 
             If FilesDownloaded = 0 Then
                 ProcessCompleted = True
