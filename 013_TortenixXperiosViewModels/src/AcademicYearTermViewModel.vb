@@ -1706,7 +1706,7 @@ Public Class AcademicYearTermViewModel
                 End If
                 ' This is set on every assignment that reaches here, including one that left
                 ' the value unchanged, because the setters call PropertyModified either way.
-                Me.ParentCollection.TermDatesChanged = True
+                If Me.ParentCollection IsNot Nothing Then Me.ParentCollection.TermDatesChanged = True
 
             Case "BreakToDate"
                 If Me.BreakToDate.HasValue Then
@@ -1716,12 +1716,12 @@ Public Class AcademicYearTermViewModel
                         Me.BreakFromDate = Me.BreakToDate.Value.AddDays(-6)
                     End If
                 End If
-                Me.ParentCollection.TermDatesChanged = True
+                If Me.ParentCollection IsNot Nothing Then Me.ParentCollection.TermDatesChanged = True
 
             ' These dates only flag the collection. Moving FromDate or ToDate does not shift,
             ' clamp or check any break date.
             Case "FromDate", "ToDate", "BreakFromDate1", "BreakToDate1", "BreakFromDate2", "BreakToDate2"
-                Me.ParentCollection.TermDatesChanged = True
+                If Me.ParentCollection IsNot Nothing Then Me.ParentCollection.TermDatesChanged = True
         End Select
     End Sub
 
