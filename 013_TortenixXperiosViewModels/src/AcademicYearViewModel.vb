@@ -1515,9 +1515,9 @@ Public Class AcademicYearViewModel
     Public Overrides Function ShowToolBarTool(ToolBarItemKey As String) As Boolean?
         Select Case ToolBarItemKey
             Case "DeleteTerm"
-                ' Shown only while editing and when at least one term in the filtered list has
-                ' ObjectState Deleted.
-                Return Me.EditModeVisible AndAlso Me.AcademicYearTermViewModelCollection IsNot Nothing AndAlso Me.AcademicYearTermViewModelCollection.VmList IsNot Nothing AndAlso Me.AcademicYearTermViewModelCollection.VmFilteredList.Any() AndAlso Me.AcademicYearTermViewModelCollection.VmFilteredList.Where(Function(x) x.ObjectState = ObjectStateEnum.Deleted).Any()
+                ' Shown only while editing and when at least one term in the filtered list is
+                ' not marked Deleted.
+                Return Me.EditModeVisible AndAlso Me.AcademicYearTermViewModelCollection IsNot Nothing AndAlso Me.AcademicYearTermViewModelCollection.VmList IsNot Nothing AndAlso Me.AcademicYearTermViewModelCollection.VmFilteredList.Any() AndAlso Me.AcademicYearTermViewModelCollection.VmFilteredList.Where(Function(x) x.ObjectState <> ObjectStateEnum.Deleted).Any()
 
             Case "Diarise"
                 ' Diarise is offered only in view mode, so it runs on the saved year, not pending
@@ -1558,7 +1558,7 @@ Public Class AcademicYearViewModel
         Dim ServerReply As ServerModelReplyContext(Of AcademicYearModel)
 
         Using AcademicYearProxy As New AcademicYearProxy(UseMaster:=UseMaster)    'Items take ID
-            ServerReply = Await AcademicYearProxy.GetAcademicYearModelAsync(ID, IncludeDependantsMask)
+            ServerReply = Await AcademicYearProxy.GetAcademicYearModelAsync(ID, Me.IncludeDependantsMask)
 
             With ServerReply
 
@@ -2059,9 +2059,12 @@ Public Class AcademicYearViewModel
 
     Public Overrides Async Function AfterUpdateProcessUserCodeAsync() As Task(Of ServerReplyContext)
 
-        ' The result of this call is replaced by the non-working update below, which alone is
-        ' returned.
-        Dim ServerReplyContext As ServerReplyContext = Await MyBase.AfterUpdateUserCodeAsync()
+        ' A failure from this call is returned. Otherwise the non-working update below supplies
+        ' the result.
+        Dim ServerReplyContext As ServerReplyContext = Await MyBase.AfterUpdateProcessUserCodeAsync()
+        If ServerReplyContext.Success = False Then
+            Return ServerReplyContext
+        End If
 
         'Do Children
         'Update Non Working Times if Academic Year has changed
