@@ -41,7 +41,7 @@ Public Class LKActivityCategoryViewModelCollection
             ' A 36-character filter with a hyphen at index 8 is taken as a GUID and matches only
             ' the item whose ID string equals it exactly. Guid.ToString gives the lower-case
             ' hyphenated form, so only that form matches.
-            If (Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-") Then
+            If (Not Me.VMLK Is Nothing AndAlso Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-") Then
                 Return Me.VMLK.Where(Function(x) x.ID.ToString = Me.LKFilter)
             End If
 
@@ -62,9 +62,9 @@ Public Class LKActivityCategoryViewModelCollection
                         End If
                     Else
                         If (XperiosViewModel.IncludeArchive = True) Then
-                            Return Me.VMLK.Where(Function(x) x.ActivityCategoryDsc.ToLower.StartsWith(Me.LKFilter.ToLower())).Take(XperiosViewModel.LookupTakeNo)
+                            Return Me.VMLK.Where(Function(x) If(x.ActivityCategoryDsc, "").ToLower.StartsWith(Me.LKFilter.ToLower())).Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            Return Me.VMLK.Where(Function(x) x.ActivityCategoryDsc.ToLower.StartsWith(Me.LKFilter.ToLower()) AndAlso x.Archive = XperiosViewModel.IncludeArchive).Take(XperiosViewModel.LookupTakeNo)
+                            Return Me.VMLK.Where(Function(x) If(x.ActivityCategoryDsc, "").ToLower.StartsWith(Me.LKFilter.ToLower()) AndAlso x.Archive = XperiosViewModel.IncludeArchive).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     End If
 
