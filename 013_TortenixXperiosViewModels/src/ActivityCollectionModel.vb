@@ -137,6 +137,10 @@ Partial Public Class PupilActivityViewModelCollection
         ' with the view mode unchanged.
         If CurrentListViewModel.IsTuitionApplicantType Then
             With Await DirectCast(CurrentListViewModel, TuitionApplicantViewModel).DefineEditStartDateAsync()
+                If Not .Success Then
+                    DisplayErrorMessage("Edit Start Date", .ErrorContext)
+                    Return .ToServerReplyContext
+                End If
             End With
             CurrentListViewModel.PerformCalculationOnChange = True
             PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.ChangeStartTuition
@@ -149,6 +153,10 @@ Partial Public Class PupilActivityViewModelCollection
 
         ElseIf CurrentListViewModel.IsGroupMemberType Then
             With Await DirectCast(CurrentListViewModel, GroupMemberViewModel).DefineEditStartDateAsync()
+                If Not .Success Then
+                    DisplayErrorMessage("Edit Start Date", .ErrorContext)
+                    Return .ToServerReplyContext
+                End If
             End With
             CurrentListViewModel.PerformCalculationOnChange = True
             PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.ChangeStartTuition
@@ -160,7 +168,7 @@ Partial Public Class PupilActivityViewModelCollection
 
     Private Async Function UpdateStartDateAsync() As Task(Of ServerReplyContext)
 
-        Dim la As UnitOfScreenUpdate = New UnitOfScreenUpdate(RootViewModel, "Change Start Dates", SelectedViewModelList.Count, 50)
+        Using la As UnitOfScreenUpdate = New UnitOfScreenUpdate(RootViewModel, "Change Start Dates", SelectedViewModelList.Count, 50)
 
         ' Requires at least one selection, and every selected item must be a
         ' TuitionApplicantViewModel; the first item's OrderedOn becomes the start date for all.
@@ -176,6 +184,7 @@ Partial Public Class PupilActivityViewModelCollection
                 la.IncrementProgress()
             End With
         Next
+        End Using
 
         ToolbarCoordinator.RefreshToolbarInline()
 
