@@ -577,8 +577,9 @@ Partial Public Class ActivityFinanceViewModel
         RaisePropertyChanged("Bursary2Amt_Visible")
         RaisePropertyChanged("Discount_Visible")
 
-        ' Delivery visibility is raised here even though the delivery amount itself is not.
+        ' Delivery visibility and the delivery amount are raised here.
         RaisePropertyChanged("DeliveryAmt_Visible")
+        RaisePropertyChanged("DeliveryAmt_Formatted")
         RaisePropertyChanged("Discount_Label")
 
     End Sub
