@@ -327,7 +327,7 @@ Partial Public Class ActivityLevelViewModel
 
             Dim DisplayViewModel As LKActivityLevelViewModel = Nothing
 
-            If LKActivityLevelViewModelCollection IsNot Nothing Then
+            If LKActivityLevelViewModelCollection IsNot Nothing AndAlso LKActivityLevelViewModelCollection.VMLK IsNot Nothing Then
 
                 DisplayViewModel = LKActivityLevelViewModelCollection.VMLK.Where(Function(c) c.ID = Me.ActivityLevel).FirstOrDefault
 
