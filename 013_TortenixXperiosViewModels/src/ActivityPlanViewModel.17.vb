@@ -149,9 +149,8 @@ Partial Public Class ActivityPlanViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                ' The null-conditional read of LedgerCode is returned as the non-nullable Guid
-                ' this property declares.
-                Return ServiceType_ServiceTypeLK?.LedgerCode
+                ' With no service type linked, Guid.Empty is returned.
+                Return If(ServiceType_ServiceTypeLK?.LedgerCode, Guid.Empty)
             End If
         End Get
     End Property
