@@ -194,7 +194,7 @@ Partial Public Class ActivityPlanViewModel
             ' The designer rate is a fixed 1, so design-time layouts never hit the zero-rate
             ' hiding rule.
             If IsDesignMode Then Return 1
-            Return VATCode_VATCodeLK?.VATRate
+            Return If(VATCode_VATCodeLK?.VATRate, 0D)
         End Get
     End Property
 
