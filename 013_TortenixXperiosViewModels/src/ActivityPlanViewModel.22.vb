@@ -97,7 +97,7 @@ Partial Public Class ActivityPlanViewModel
                        " electing one of these will allow you to group and report on your different types of Activities"
             Case "ProgressActivities"
                 Return "Select this tick box if you would like pupils from this year to be automatically progressed to next year"
-            Case "Linked to Terms"
+            Case "LinkedToTerms"
                 Return "Select this tick box if you would like the diary entries for this activity to match your defined terms"
             Case "Status"
                 Return "Select the current status of this activity"
