@@ -20,7 +20,7 @@ Partial Public Class ActivityPlanViewModel
 				Return Rtn.ToServerReplyContext
 			End If
 
-			CurrentActivityPlanYearViewModel.PupilActivitiesLoaded = True
+			ActivityPlanYearViewModel.PupilActivitiesLoaded = True
 		End If
 
 
@@ -87,7 +87,10 @@ Partial Public Class ActivityPlanViewModel
 				Next
 
 				' Every year is committed, whether or not it was clipped.
-				Await ItemVM.CommitModifiedChangesAsync()
+				Dim YearRtn As ServerReplyContext = Await ItemVM.CommitModifiedChangesAsync()
+				If YearRtn.Success = False Then
+					Return YearRtn
+				End If
 			Next
 		Next
 
@@ -95,9 +98,10 @@ Partial Public Class ActivityPlanViewModel
 		Dim rtn As ServerLKModelListReplyContext(Of Models.LKActivityPlanYearModel) = Await CurrentActivityPlanYearViewModelProxy.List.GetAllModfiedItemsAsync(Os)
 		If rtn.Success = False Then
 			System.Diagnostics.Debug.WriteLine("Failed to get modified items " & rtn.ErrorContext.ToString())
+			Return rtn.ToServerReplyContext
 		Else
 			' Modified plan years take the plan's dates only if the modified items were fetched. A
-			' failed fetch is only logged.
+			' failed fetch is returned to the caller.
 			For Each modifieditem As Models.ILKActivityPlanYearModel In CurrentActivityPlanYearViewModelProxy.List.ChangeLog.Values
 				modifieditem.ActivityPlanLkvm.EndDate = EndDate
 				modifieditem.ActivityPlanLkvm.StartDate = StartDate
@@ -110,7 +114,7 @@ Partial Public Class ActivityPlanViewModel
 			System.Diagnostics.Debug.WriteLine("Save ActivityPlanViewModel failed " & Rtn1.ErrorContext.ToString())
 		End If
 
-		' The plan's own save result is returned, not the results from the years.
+		' Once the years are saved, the plan's own save result is returned.
 		Return Rtn1
 
 	End Function
