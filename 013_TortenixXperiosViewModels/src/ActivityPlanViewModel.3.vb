@@ -89,7 +89,7 @@ Partial Public Class ActivityPlanViewModel
                 ' Checking needs at least one available VAT code. With none, a message is shown
                 ' and the setter exits before raising any notification or recording a
                 ' modification.
-                If AvailableVATCodeLK.Count = 0 Then
+                If AvailableVATCodeLK Is Nothing OrElse AvailableVATCodeLK.Count = 0 Then
                     DisplayMessage("Select " & VATCode_Label,
                                     "No 'VATCodes' found. Please close this form and define at least one 'VATCode' in order to select this option")
                     Exit Property
@@ -610,7 +610,7 @@ Partial Public Class ActivityPlanViewModel
     End Property
 
     ''' <summary>
-    ''' May return Nothing, which VATCode_IsChecked reads through Count when the box is checked.
+    ''' May return Nothing, which VATCode_IsChecked treats as an empty list when the box is checked.
     ''' </summary>
     Public ReadOnly Property AvailableVATCodeLK() As List(Of LKVATCodeViewModel)
         Get
