@@ -747,7 +747,7 @@ Partial Public Class ActivityPlanViewModel
                     Case 16384
                         result = "Repairer"
                     Case 32768
-                        result = "XperiosTeacher"
+                        result = "XperiosCustomer"
                     Case Else
                         result = ""
                 End Select
