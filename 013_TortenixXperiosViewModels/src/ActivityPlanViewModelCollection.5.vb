@@ -96,11 +96,12 @@ Partial Public Class ActivityPlanViewModelCollection
 
         End If
         If Not SLALoaded.Contains(SchoolID) Then
-            ' The school is marked before the request, so a later call for the same school never
-            ' fetches its SLAs again, whatever this request returns.
+            ' The school is marked before the request, so a later call for the same school does not
+            ' fetch its SLAs again unless this request fails.
             SLALoaded.Add(SchoolID)
             Dim SLAReply = Await SLAViewModelCollection.GetLookupByContactIDAsync(SchoolID, False)
             If Not SLAReply.Success Then
+                SLALoaded.Remove(SchoolID)
                 Call DisplayErrorMessage("LoadAsync SLAs", SLAReply.ErrorContext, True, Nothing)
                 Return SLAReply
             End If
