@@ -201,8 +201,8 @@ Partial Public Class ActivityPlanYearViewModel
                 If MatchingMakeUpRecord.TaskResult Is Nothing Then
                   ' This session hasn't expired yet 
                   DiaryVariationVm.UnconfimedSessions += 1
-                  If DiaryViewModelGroup.StartDateTime IsNot Nothing Then
-                    If DiaryViewModelGroup.StartDateTime >= System.DateTime.Now.AddDays(1) Then
+                  If MatchingMakeUpRecord.StartDateTime IsNot Nothing Then
+                    If MatchingMakeUpRecord.StartDateTime >= System.DateTime.Now.AddDays(1) Then
                       ' Not counted as a missing confirmation because the confirmation should not be done until the session is complete
                       Continue For
                     End If
