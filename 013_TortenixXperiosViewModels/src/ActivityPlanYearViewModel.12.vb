@@ -61,7 +61,7 @@ Partial Public Class ActivityPlanYearViewModel
                                                            .Owner = SomeDiaryViewModel.Owner,
                                                            .Subject = SomeDiaryViewModel.Subject,
                                                            .Location = SomeDiaryViewModel.Location,
-                                                           .SubLocation = SomeDiaryViewModel.Subject,
+                                                           .SubLocation = SomeDiaryViewModel.SubLocation,
                                                            .Description = SomeDiaryViewModel.Description,
                                                            .ContactCategory = CInt(SomeDiaryViewModel.ContactCategory),
                                                            .ActivityPlan = ActivityPlan,
@@ -127,8 +127,10 @@ Partial Public Class ActivityPlanYearViewModel
             Dim aLKTeacherViewModel As LKTeacherViewModel = (From x In SomeDiaryViewModel.TeacherLK
                                                              Where x.ID = SomeDiaryViewModel.Owner).FirstOrDefault
             aNewLKDiaryModel.TeacherID = SomeDiaryViewModel.Owner
-            aNewLKDiaryModel.FirstName = aLKTeacherViewModel.FirstName
-            aNewLKDiaryModel.LastName = aLKTeacherViewModel.LastName
+            If aLKTeacherViewModel IsNot Nothing Then
+              aNewLKDiaryModel.FirstName = aLKTeacherViewModel.FirstName
+              aNewLKDiaryModel.LastName = aLKTeacherViewModel.LastName
+            End If
             ' The lookup runs on the collection rather than SomeDiaryViewModel. When no match is
             ' found, nothing is reset.
             Dim myDiary As DiaryViewModel = (From x In ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList
@@ -176,6 +178,7 @@ Partial Public Class ActivityPlanYearViewModel
                   aNewLKDiaryModel.ContactTimeBand2Duration = TheTuitionApplicantViewModel.LKTuitionApplicantViewModel.ContactTimeBand2Duration
                   aNewLKDiaryModel.ActivityPlanType = MyIPupilActivityViewModel.ActivityPlanType
                 Catch ex As Exception
+                  retVal.SetError("Commit Diary Changes", ex, "CommitDiaryChanges", "")
                 End Try
               End If
             Else
