@@ -291,11 +291,11 @@ Partial Public Class ActivityPlanYearViewModel
             End If
 
             ' This is cleared only when the whole calculation finishes. If an exception
-            ' occurs, it stays set and the counters keep whatever was tallied up to that
-            ' point.
+            ' occurs, it stays set, the counters keep whatever was tallied up to that
+            ' point and the error is shown.
             CalculationRequired = False
         Catch ex As Exception
-
+            DisplayErrorMessage("Calculate Stats", ex)
         End Try
 
     End Sub
