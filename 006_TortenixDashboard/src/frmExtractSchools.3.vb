@@ -26,20 +26,20 @@ Partial Public Class frmExtractSchools
             dtoExtactParamaters.SpecificSchool = CType(cbxSchoolSpecific.Value, Guid?)
         End If
         'Area
-        If chkArea.Checked Then
+        If rdoSchoolsAll.Checked AndAlso chkArea.Checked Then
             dtoExtactParamaters.Area = CType(cbxArea.Value, Guid?)
         End If
         'Sector
-        If chkSector.Checked Then
+        If rdoSchoolsAll.Checked AndAlso chkSector.Checked Then
             dtoExtactParamaters.Department = CType(cbxSector.Value, Guid?)
         End If
         'ChargeCategory
-        If chkChargeCategory.Checked Then
+        If rdoSchoolsAll.Checked AndAlso chkChargeCategory.Checked Then
             dtoExtactParamaters.ChargeCategory = CType(cbxChargeCategory.Value, Guid?)
         End If
 
         'School Type
-        If chkSchoolType.Checked Then
+        If rdoSchoolsAll.Checked AndAlso chkSchoolType.Checked Then
             dtoExtactParamaters.SchoolType = CType(cbxSchoolType.Value, Guid?)
         End If
 
