@@ -313,31 +313,31 @@ Partial Public Class frmExtractGroups
 
     ''' <summary>
     ''' Builds only the parameter object. The SQL text itself comes from Group.GetGroupExtract.
-    ''' A filter is set only when its checkbox is ticked, and it takes the combo's Value as is,
-    ''' which is Nothing if nothing was picked.
+    ''' A filter is set only under "all groups" when its checkbox is ticked, and it takes the
+    ''' combo's Value as is, which is Nothing if nothing was picked.
     ''' </summary>
     Private Function GetSQL() As String
         Dim objParam As New dtoExtractGroupParameters
         objParam.IncludeNotes = chkIncludeNotes.Checked
         objParam.IncludeUserFields = chkIncludeUserFields.Checked
 
-        If chkArea.Checked Then
+        If rdoGroupsAll.Checked AndAlso chkArea.Checked Then
             objParam.Area = cbxArea.Value
         End If
 
-        If chkBillingType.Checked Then
+        If rdoGroupsAll.Checked AndAlso chkBillingType.Checked Then
             objParam.BillingType = cbxBillingType.Value
         End If
 
-        If chkChargeCategory.Checked Then
+        If rdoGroupsAll.Checked AndAlso chkChargeCategory.Checked Then
             objParam.ChargeCategory = cbxChargeCategory.Value
         End If
 
-        If chkDepartment.Checked Then
+        If rdoGroupsAll.Checked AndAlso chkDepartment.Checked Then
             objParam.Department = cbxDepartment.Value
         End If
 
-        If chkGenre.Checked Then
+        If rdoGroupsAll.Checked AndAlso chkGenre.Checked Then
             objParam.Genre = cbxGenre.Value
         End If
 
