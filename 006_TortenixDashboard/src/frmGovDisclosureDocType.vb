@@ -180,7 +180,7 @@ Public Class frmGovDisclosureDocType : Inherits frmRecordCardBase
                 End If
                 Return True
             Case "GovDisclosureDocType_UploadDocument"
-                Dim op As New System.Windows.Forms.OpenFileDialog
+                Using op As New System.Windows.Forms.OpenFileDialog
                 op.Filter = "Word 2007+ (*.docx)|*.docx|Word 97-2003 (*.doc)|*.doc"
 
                 If op.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
@@ -209,6 +209,7 @@ Public Class frmGovDisclosureDocType : Inherits frmRecordCardBase
                         RefreshRibbon()
                     End If
                 End If
+                End Using
                 Return True
             Case "GovDisclosureDocType_DownloadDocument"
                 Dim fn As String
@@ -222,8 +223,10 @@ Public Class frmGovDisclosureDocType : Inherits frmRecordCardBase
                     End Using
                 End Using
                 Dim wb As New System.Windows.Forms.WebBrowser
-                ' Passing True opens the file in a new window instead of inside this form.
+                ' Passing True opens the file in a new window instead of inside this form. The
+                ' browser is released when this form closes.
                 wb.Navigate(fn, True)
+                AddHandler Me.FormClosed, Sub() wb.Dispose()
                 Me.Show()
                 Return True
             Case Else
