@@ -67,6 +67,7 @@ Public Class frmConfirmBase
             Case "AboutTortenix"
                 Dim frm As New frmAbout
                 frm.ShowDialog()
+                frm.Dispose()
 
             Case "Confirm"
                 Confirm()
