@@ -102,6 +102,7 @@ Public Class frmReadOnlyBase
                 Case "AboutTortenix"
                     Dim frmA As New frmAbout
                     frmA.ShowDialog()
+                    frmA.Dispose()
                 Case "Close"
                     Me.Close()
                 Case "Refresh"
