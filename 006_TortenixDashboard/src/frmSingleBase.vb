@@ -271,6 +271,7 @@ Public Class frmSingleBase
                 Case "AboutTortenix"
                     Dim frm As New frmAbout()
                     frm.ShowDialog()
+                    frm.Dispose()
                 Case "SaveAndClose"
                     'This is set in the form to be as follows:
                     ' at the end either
