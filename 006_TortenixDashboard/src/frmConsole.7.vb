@@ -381,6 +381,7 @@ Partial Class frmConsole
                     Dim CurForm = New frmAbout
 
                     CurForm.ShowDialog()
+                    CurForm.Dispose()
 
 
                 Case "SortOrder"
