@@ -95,6 +95,7 @@ Public Class frmEditBase
                 Case "AboutTortenix"
                     Dim aboutbox As New frmAbout
                     aboutbox.ShowDialog()
+                    aboutbox.Dispose()
                 Case "ApplyChanges"
                     ApplyChanges()
                     RaiseEvent ChangesApplied(Me, New EventArgs)
