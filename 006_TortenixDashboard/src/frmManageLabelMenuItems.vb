@@ -56,11 +56,12 @@ Public Class frmManageLabelMenuItems
 
                 ofile.DefaultExt = ".lblx"
                 ofile.Filter = "Label Definitions (*.lblx)|*.lblx"
+                ofile.Multiselect = True
                 Dim Results As DialogResult = ofile.ShowDialog
                 If Results = Windows.Forms.DialogResult.OK Then
-                    ' Duplicates are checked by file name within the selected group only, so the
-                    ' same name may exist in another group.
-                    If FileExists(ofile.SafeFileName) Then
+                    ' Duplicates are checked by file name, for every chosen file, within the
+                    ' selected group only, so the same name may exist in another group.
+                    If Array.Exists(ofile.SafeFileNames, Function(sName) CBool(FileExists(sName))) Then
                         CoreFunctions.ShowErrorMessage("This document already exist in the menu structure", "Add Document")
                         Exit Sub
                     End If
