@@ -145,8 +145,9 @@ Public Class frmParentRelationshipType
             UpdateOK = True
 
         Catch ex As Exception
-            ' Any save error is swallowed here. Modified stays True, so the entry is not treated
+            ' Any save error is reported here. Modified stays True, so the entry is not treated
             ' as saved.
+            CoreFunctions.ShowErrorMessage(ex.Message, "RelationshipType")
             UpdateOK = False
         End Try
 
