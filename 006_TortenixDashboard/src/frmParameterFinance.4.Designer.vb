@@ -717,7 +717,7 @@ Partial Class frmParameterFinance
         '
         Me.curGeneralEnrolmentFee.Location = New System.Drawing.Point(36, 103)
         Me.curGeneralEnrolmentFee.MaskInput = "£nnn.nn"
-        Me.curGeneralEnrolmentFee.MaxValue = New Decimal(New Integer() {9999, 0, 0, 65536})
+        Me.curGeneralEnrolmentFee.MaxValue = New Decimal(New Integer() {99999, 0, 0, 131072})
         Me.curGeneralEnrolmentFee.MinValue = New Decimal(New Integer() {0, 0, 0, 0})
         Me.curGeneralEnrolmentFee.Name = "curGeneralEnrolmentFee"
         Me.curGeneralEnrolmentFee.Size = New System.Drawing.Size(60, 21)
