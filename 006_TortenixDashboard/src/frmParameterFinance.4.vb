@@ -498,7 +498,7 @@ Partial Public Class frmParameterFinance
 			Else
 				cbxDDLedgerCode.Value = m_tblParameterFinance.DDLedgerCodeID
 			End If
-			IIf(m_tblParameterFinance.DDBillingType Is Nothing, cbxDDLedgerCode.Value = oDL.LedgerCodeLookup(False)(0).ID, cbxDDLedgerCode.Value = m_tblParameterFinance.DDLedgerCodeID)
+			If m_tblParameterFinance.DDBillingType IsNot Nothing Then cbxDDBillingType.Value = m_tblParameterFinance.DDBillingType
 		End Using
 		Using oDL As New Department(CoreV4.Common.ConnectionKey)
 			If m_tblParameterFinance.DDDepartment Is Nothing Then
