@@ -146,7 +146,7 @@ Public Class frmPrintOverdueLetter
                 Rep.RunTimeLocalFields.Add("__ReportBusinessTelNo", Common.curConfiguration.TelNo)
                 Rep.RunTimeLocalFields.Add("__ReportBusinessFaxNo", Common.curConfiguration.FaxNo)
                 Rep.RunTimeLocalFields.Add("__ReportBusinessEmail", Common.curConfiguration.EmailAddress)
-                Rep.RunTimeLocalFields.Add("__ReportLetterDate", Format(Me.dtpLetterDate.Value.Date, "dd-MMM-yyyy"))
+                Rep.RunTimeLocalFields.Add("__ReportLetterDate", Format(ReportLetterDate, "dd-MMM-yyyy"))
                 Me.Reports.Add(Rep)
             ElseIf Me.rdoSchool.Checked Then
                 Rep = New Report(Reflection.Assembly.GetExecutingAssembly, "OverdueVenueLetter")
