@@ -353,6 +353,7 @@ Public Class frmPrintPupilRegister
             chkActivityPlan.Checked = False
         Else
             cbxSchool.Visible = False
+            chkActivityPlan.Checked = False
             chkActivityPlan.Visible = False
             cbxActivityPlan.Visible = False
         End If
