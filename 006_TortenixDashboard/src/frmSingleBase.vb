@@ -311,7 +311,7 @@ Public Class frmSingleBase
 #Region "RibbonControl"
     Public Function getRibbonTab(ByVal key As String) As Infragistics.Win.UltraWinToolbars.RibbonTab
 
-        If tbSingleBase.Ribbon.Tabs(key) IsNot Nothing Then
+        If tbSingleBase.Ribbon.Tabs.Exists(key) Then
             Return tbSingleBase.Ribbon.Tabs(key)
         Else
             ' The caller gets Nothing after the message and must check for it.
