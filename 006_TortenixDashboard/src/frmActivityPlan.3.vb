@@ -191,10 +191,10 @@ Partial Public Class frmActivityPlan
     End Sub
 
     Private Sub cbxTeacher_RowSelected(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowSelectedEventArgs) Handles cbxTeacher.RowSelected
-        If Not cbxTeacher.Value Is Nothing Then
+        If Not cbxTeacher.Value Is Nothing AndAlso Not dgProvision.ActiveRow Is Nothing Then
             For Each oRow As UltraGridRow In dgProvision.DisplayLayout.Bands("tblProvision").GetRowEnumerator(GridRowType.DataRow)
                 ' Only provisions starting strictly after the active row's get the teacher. The
-                ' active row and earlier rows keep theirs, and an active row must exist.
+                ' active row and earlier rows keep theirs; with no active row nothing is copied.
                 If oRow.Cells("StartDate").Value > dgProvision.ActiveRow.Cells("StartDate").Value Then
                     oRow.Cells("Teacher").Value = cbxTeacher.Value
                 End If
