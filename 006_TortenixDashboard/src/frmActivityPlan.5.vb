@@ -76,14 +76,14 @@ Partial Public Class frmActivityPlan
                     dgProvisionRow.Cells("NoOfSessions").Value = nSessions
                 Else
                     ' Whole days divided by 7. For example, 70 days apart gives 10 sessions.
-                    dgProvisionRow.Cells("NoOfSessions").Value = DateDiff(DateInterval.Day, CDate(dgProvisionRow.Cells("StartDate").Value), CDate(dgProvisionRow.Cells("EndDate").Value)) / 7
+                    dgProvisionRow.Cells("NoOfSessions").Value = DateDiff(DateInterval.Day, CDate(dgProvisionRow.Cells("StartDate").Value), CDate(dgProvisionRow.Cells("EndDate").Value)) \ 7
                 End If
 
             End If
 
             If Me.rdoBiWeekly.Checked Then
                 ' Whole days divided by 14. For example, 70 days apart gives 5 sessions.
-                dgProvisionRow.Cells("NoOfSessions").Value = DateDiff(DateInterval.Day, CDate(dgProvisionRow.Cells("StartDate").Value), CDate(dgProvisionRow.Cells("EndDate").Value)) / 14
+                dgProvisionRow.Cells("NoOfSessions").Value = DateDiff(DateInterval.Day, CDate(dgProvisionRow.Cells("StartDate").Value), CDate(dgProvisionRow.Cells("EndDate").Value)) \ 14
             End If
 
             If Me.rdoMonthly.Checked Then
