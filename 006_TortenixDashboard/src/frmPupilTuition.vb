@@ -997,11 +997,15 @@ Public Class frmPupilTuition
     End Sub
 
     ''' <summary>
-    ''' Showing reveals each combo only if its box is ticked. Hiding leaves the combos as they are.
+    ''' Showing reveals each combo only if its box is ticked. Hiding hides the combos as well.
     ''' </summary>
     Private Sub finance_SetVisibility(Optional ByVal visible As Boolean = True)
         Me.chkSubsidy.Visible = visible
         Me.chkTuitionRemission.Visible = visible
+        If Not visible Then
+            Me.cbxSubsidy.Visible = False
+            Me.cbxTuitionRemission.Visible = False
+        End If
         If Me.chkSubsidy.Checked AndAlso visible Then
             Me.cbxSubsidy.Visible = True
         End If
