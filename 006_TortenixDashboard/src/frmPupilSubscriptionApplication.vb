@@ -64,7 +64,7 @@ Public Class frmPupilSubscriptionApplication
         ' of the last day of month 8 in year Y.
         sAcademicYear = CShort(IIf(Now.Month >= ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).StartAcademicYearMonth, Now.Year, Now.Year - 1))
         m_AcademicYearFromDate = New Date(sAcademicYear, ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).StartAcademicYearMonth, 1)
-        m_AcademicYearToDate = New Date(sAcademicYear + 1, ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).StartAcademicYearMonth - 1, Date.DaysInMonth(sAcademicYear + 1, ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).StartAcademicYearMonth - 1))
+        m_AcademicYearToDate = m_AcademicYearFromDate.AddYears(1).AddDays(-1)
 
         ' Billing periods are only loaded here when the subscription lookup already left a row
         ' selected.
