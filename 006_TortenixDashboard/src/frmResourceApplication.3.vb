@@ -70,11 +70,9 @@ Partial Public Class frmResourceApplication
 
             'A parameter allows to select the month start of the school year.
             m_AcademicYearFromDate = New Date(swYear, ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).StartAcademicYearMonth, 1)
-            ' The year ends on the last day of the month before the start month, in the following
-            ' year. With a start month of 9 and swYear Y, this gives 1 September Y to 30 August...
-            ' no: 31 August Y+1, since DaysInMonth supplies 31. StartAcademicYearMonth must be 2
-            ' to 12 here, because a value of 1 makes the month argument 0 and New Date throws.
-            m_AcademicYearToDate = New Date(swYear + 1, ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).StartAcademicYearMonth - 1, Date.DaysInMonth(swYear + 1, ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).StartAcademicYearMonth - 1))
+            ' The year ends on the last day of the month before the start month, one year after
+            ' the start date. With a start month of 9 and swYear Y, this gives 31 August Y+1.
+            m_AcademicYearToDate = m_AcademicYearFromDate.AddYears(1).AddDays(-1)
 
             ' Disable buttons as the data defining the tyoe of activity cannot be changed
             chkReceiptRequired.Enabled = False
