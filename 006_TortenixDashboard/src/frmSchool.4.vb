@@ -37,12 +37,13 @@ Partial Public Class frmSchool
                         If (ContactID <> tblSchool.SecondaryContactID OrElse tblSchool.SecondaryContactID Is Nothing) AndAlso (ContactID <> tblSchool.ThirdContactID OrElse tblSchool.ThirdContactID Is Nothing) Then ' Not the same as the other contacts
                             tblSchool.PrimaryContactID = ContactID
                             ' Both the school and the fetched contact stop tracking before the
-                            ' contact is attached. Only the contact resumes tracking afterwards.
+                            ' contact is attached, and both resume tracking afterwards.
                             tblSchool.StopTrackingAll()
                             Dim contact2 = c.GetContact(ContactID)
                             contact2.StopTrackingAll()
                             tblSchool.tblContactByPrimaryContactID = contact2
                             contact2.StartTrackingAll()
+                            tblSchool.StartTrackingAll()
                         Else
                             CoreFunctions.ShowMessage("Primary Contact can not be the same as either Secondary Contact or Third Contact", "School Contacts")
                             Exit Sub
@@ -55,6 +56,7 @@ Partial Public Class frmSchool
                             contact2.StopTrackingAll()
                             tblSchool.tblContactBySecondaryContactID = contact2
                             contact2.StartTrackingAll()
+                            tblSchool.StartTrackingAll()
                         Else
                             CoreFunctions.ShowMessage("Secondary Contact can not be the same as either Primary Contact or Third Contact", "School Contacts")
                             Exit Sub
@@ -67,6 +69,7 @@ Partial Public Class frmSchool
                             contact2.StopTrackingAll()
                             tblSchool.tblContactByThirdContactID = contact2
                             contact2.StartTrackingAll()
+                            tblSchool.StartTrackingAll()
                         Else
                             CoreFunctions.ShowMessage("Third Contact can not be the same as either Primary Contact or Secondary Contact", "School Contacts")
                             Exit Sub
