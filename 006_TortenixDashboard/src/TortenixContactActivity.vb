@@ -411,6 +411,8 @@ Partial Public Class TortenixContactActivity
                         picOMat.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
 
                         Dim b As Byte() = ms.ToArray
+                        ms.Dispose()
+                        picOMat.Dispose()
 
                         If (b.Length / 1024) > 2048 Then
                             CoreFunctions.ShowErrorMessage("The attach image size can not be greater than 2 megabytes", "Upload Attachment")
