@@ -311,6 +311,8 @@ Public Class TortenixContactActivityTask
                         ' applies to the JPEG bytes, not to the original bitmap.
                         bmp.Save(str, ImageFormat.Jpeg)
                         Dim imgData() As Byte = str.ToArray()
+                        str.Dispose()
+                        bmp.Dispose()
                         If imgData.Length / 1024 > (1024 * 2) Then
                             CoreFunctions.ShowErrorMessage("The attach image size can not be greater than 2 megabytes", "Upload Attachment")
                         Else
