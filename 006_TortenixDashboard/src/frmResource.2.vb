@@ -146,11 +146,9 @@ Partial Public Class frmResource
         AddHandler txtAccessories.TextChanged, AddressOf FormDataChanged
         AddHandler txtCondition.TextChanged, AddressOf FormDataChanged
 
-        ' Date pickers mark the form modified when they are entered, not when their value changes,
-        ' so tabbing through one dirties the record.
-        AddHandler dtpDisposalDate.Enter, AddressOf FormDataChanged
-        AddHandler dtpPurchase.Enter, AddressOf FormDataChanged
-        AddHandler dtpLastTested.Enter, AddressOf FormDataChanged
+        AddHandler dtpDisposalDate.ValueChanged, AddressOf FormDataChanged
+        AddHandler dtpPurchase.ValueChanged, AddressOf FormDataChanged
+        AddHandler dtpLastTested.ValueChanged, AddressOf FormDataChanged
 
         AddHandler optDisposedOfReason.ValueChanged, AddressOf FormDataChanged
 
