@@ -356,6 +356,7 @@ Partial Public Class frmParent
         Me.tblParent.tblContact.AddressLine2 = Me.TortenixAddress1.AddressLine2
         Me.tblParent.tblContact.Town = Me.TortenixAddress1.Town
         Me.tblParent.tblContact.County = Me.TortenixAddress1.County
+        Me.tblParent.tblContact.Country = Me.TortenixAddress1.Country
         Me.tblParent.tblContact.PostCode = Me.TortenixAddress1.PostCode
 
         Me.tblParent.tblContact.Title = Me.TortenixName1.Title
