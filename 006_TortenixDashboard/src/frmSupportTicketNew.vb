@@ -123,6 +123,7 @@ Public Class frmSupportTicketNew
                 supportTicketAttachment.Display(m_supportTicketEvent, frmSupportTicketAttachment.AttachmentDisplayMode.NewSupportEvent, m_listOfAttachments)
                 AddHandler supportTicketAttachment.AttachmentsAdded, AddressOf AttachmentsAdded
                 supportTicketAttachment.ShowDialog()
+                supportTicketAttachment.Dispose()
             Case "Save"
                 'check rich text box has info
                 If rtbDetail.Text <> "" And
