@@ -241,6 +241,7 @@ Public Class frmSupportTicketView
                     attachment.Display(dgSupportTickets.ActiveRow.ListObject, frmSupportTicketAttachment.AttachmentDisplayMode.ViewTicket, New List(Of dtoSupportTicketAttachment))
 
                     attachment.ShowDialog()
+                    attachment.Dispose()
                 End If
 
             Case "Print"
