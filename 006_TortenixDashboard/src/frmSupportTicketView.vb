@@ -80,9 +80,11 @@ Public Class frmSupportTicketView
         'until it has stopped
         If bwWebService.IsBusy = True Then
             ' RunWorkerAsync throws while the worker is busy, so a fetch still running for an
-            ' earlier ticket is cancelled and waited out first.
+            ' earlier ticket is cancelled and waited out first. IsBusy clears only when the
+            ' completion message posted to this thread runs, so messages are pumped while waiting.
             bwWebService.CancelAsync()
             Do While bwWebService.IsBusy = True
+                Application.DoEvents()
                 Threading.Thread.Sleep(100)
             Loop
         End If
@@ -91,6 +93,15 @@ Public Class frmSupportTicketView
 
         ' Clears the row left active by a previously displayed ticket.
         dgSupportTickets.ActiveRow = Nothing
+        ' Nothing of a previously displayed ticket stays on view, or in the list that is printed,
+        ' when this ticket's fetch fails or returns no events.
+        listOfSupportTicketEvents = New List(Of Tortenix.Manager.DataObject.dtoSupportTicketEvent)
+        dgSupportTickets.DataSource = Nothing
+        TortenixRichTextDisplay.DisplayText = ""
+        tbMain.Tools("OpenTicket").SharedProps.Enabled = False
+        tbMain.Tools("CloseTicket").SharedProps.Enabled = False
+        tbMain.Tools("NewEvent").SharedProps.Enabled = False
+        tbMain.Tools("ShowAttachment").SharedProps.Enabled = False
 
 
         txtTicketNo.Text = m_SupportTicket.Ticket
@@ -437,6 +448,14 @@ Public Class frmSupportTicketView
         Dim myRect As Rectangle
         Dim currentY As Integer = 40
         Dim printRTB As TortenixRichTextDisplay = New TortenixRichTextDisplay
+        ' Called on every way out of this page, so the drawing objects are not left for the
+        ' finalizer.
+        Dim releasePrintObjects As Action = Sub()
+                                                blackBrush.Dispose()
+                                                backFormat.Dispose()
+                                                iFont.Dispose()
+                                                printRTB.Dispose()
+                                            End Sub
 
         backFormat.Alignment = StringAlignment.Near
         backFormat.LineAlignment = StringAlignment.Center
@@ -446,6 +465,7 @@ Public Class frmSupportTicketView
         myRect = New Rectangle(30, currentY, 400, 30)
         e.Graphics.DrawString("Tortenix Support Ticket", iFont, blackBrush, myRect, backFormat)
         currentY += 30
+        iFont.Dispose()
         iFont = New Font("Arial", 8)
 
         ' Display ticket No header
@@ -518,6 +538,7 @@ Public Class frmSupportTicketView
 
                 If checkPrint < printRTB.TextLength Then
                     e.HasMorePages = True
+                    releasePrintObjects()
                     Exit Sub
                 Else
 
@@ -563,7 +584,11 @@ Public Class frmSupportTicketView
 
                                     attachmentType = enumAttachmentType.Image
                                     Dim myStream As New System.IO.MemoryStream(dto.Attachment)
-                                    ImagePrint = New System.Drawing.Bitmap(myStream)
+                                    ' A bitmap needs its stream open for as long as it is used,
+                                    ' so a copy that does not need it is kept instead.
+                                    Using streamImage As New System.Drawing.Bitmap(myStream)
+                                        ImagePrint = New System.Drawing.Bitmap(streamImage)
+                                    End Using
                                     myStream.Close()
 
                                     'If page width > 450 then resize to 450 width and resize height proportionally 
@@ -610,6 +635,7 @@ Public Class frmSupportTicketView
 
                                 HasMoreAttachments = True
                                 e.HasMorePages = True
+                                releasePrintObjects()
                                 Exit Sub
 
                             Else
@@ -640,6 +666,11 @@ Public Class frmSupportTicketView
                             ' attachment still counts as printed, so it is not retried on a later
                             ' page.
                             e.Graphics.DrawString("(Error - " & ex.Message & ")", iFont, blackBrush, myRect, backFormat)
+                        Finally
+                            If ImagePrint IsNot Nothing Then
+                                ImagePrint.Dispose()
+                                ImagePrint = Nothing
+                            End If
                         End Try
                         PrintedAttachmentNo += 1
                     End If
@@ -660,6 +691,8 @@ Public Class frmSupportTicketView
             PrintedEventNo += 1
 
         Loop
+
+        releasePrintObjects()
 
     End Sub
 
@@ -687,11 +720,11 @@ Public Class frmSupportTicketView
             dgSupportTickets.DataBind()
 
         Catch ex As Exception
-
+            ShowMessage(ex.Message, "Create Event")
         End Try
 
-        ' The form is closed, and so hidden, even when saving fails, because exceptions above are
-        ' swallowed.
+        ' The form is closed, and so hidden, even when saving fails, once the error has been
+        ' shown.
         Me.Close()
 
     End Sub
