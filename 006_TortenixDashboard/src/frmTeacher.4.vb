@@ -340,6 +340,7 @@ Partial Public Class frmTeacher
                 ' saved.
                 m_tblContactlistmembers = Me.TortenixContactListMembership1.AddMember()
                 Me.TortenixContactListMembership1.dgContactList.DataBind()
+                Modified = True
                 Return True
 
 
