@@ -18,6 +18,7 @@ Partial Public Class frmTeacher
     Private ProfileDisplayed As Boolean = False
     Private AccessDisplayed As Boolean = False
     Private PaymentsDisplayed As Boolean = False
+    Private ContactListsDisplayed As Boolean = False
     ''' <summary>
     ''' Holds the teacher as loaded by Populate. The activity sort and the events display read from
     ''' it rather than from tblTeacher.
@@ -397,8 +398,10 @@ Partial Public Class frmTeacher
             End If
 
             'Points to remember if the Code is after the DisplayData() line
+            ContactListsDisplayed = False
             If tabControl.Tabs("ContactLists").Selected Then
                 TortenixContactListMembership1.Display(m_FunctionKey, tblTeacher.TeacherID)
+                ContactListsDisplayed = True
             End If
 
             ' Pay-scale, activity and contact-list data are bound only when their tab is already

@@ -211,9 +211,15 @@ Partial Public Class frmTeacher
                     HideRibbonTab("Notes", "Home")
                     HideRibbonTab("Bio", "Home")
                     HideRibbonTab("HireLoan", "Home")
-                    HideRibbonTab("Access", True)
+                    HideRibbonTab("Access", "Home")
+                    HideRibbonTab("Events", "Home")
                     ShowRibbonTab("ContactLists", True)
-                    If Me.AccessDisplayed = False Then Me.TortenixContactListMembership1.Display(m_FunctionKey, Me.tblTeacher.TeacherID)
+                    ' Contact list membership is loaded once per record. Later visits keep the
+                    ' control's current state, unsaved membership changes included.
+                    If Me.ContactListsDisplayed = False Then
+                        Me.TortenixContactListMembership1.Display(m_FunctionKey, Me.tblTeacher.TeacherID)
+                        Me.ContactListsDisplayed = True
+                    End If
 
                 Case "Payments"
                     HideRibbonTab("Activity", "Home")
@@ -228,7 +234,10 @@ Partial Public Class frmTeacher
                     HideRibbonTab("HireLoan", "Home")
                     ShowRibbonTab("Payments", True)
                     ShowPayments()
-                    If Me.AccessDisplayed = False Then Me.TortenixContactListMembership1.Display(m_FunctionKey, Me.tblTeacher.TeacherID)
+                    If Me.ContactListsDisplayed = False Then
+                        Me.TortenixContactListMembership1.Display(m_FunctionKey, Me.tblTeacher.TeacherID)
+                        Me.ContactListsDisplayed = True
+                    End If
 
                 Case "Hire"
                     showHireDetails()
@@ -259,7 +268,7 @@ Partial Public Class frmTeacher
             End Select
 
         Catch ex As Exception
-
+            CoreFunctions.ShowErrorMessage(ex.Message, "Teacher")
         End Try
     End Sub
 
