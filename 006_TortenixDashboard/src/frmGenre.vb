@@ -92,9 +92,12 @@ Public Class frmGenre
                 End If
                 ActiveLKRow.ID = tblGenre.Genre
                 ActiveLKRow.RecordDsc = tblGenre.GenreDsc
-                ' Stepping forward and back keeps the position but refreshes the edited row.
+                ' Stepping forward and back refreshes the edited row. On the last row the forward
+                ' step stays put and the back step leaves it, so the position is put back after.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position = LKbm.Position + 1
                 LKbm.Position = LKbm.Position - 1
+                LKbm.Position = LKpos
             End If
 
             Using tblData As New Genre(CoreV4.Common.ConnectionKey)
