@@ -106,10 +106,12 @@ Public Class frmFunding
                 End If
                 ActiveLKRow.ID = tblFunding.Funding
                 ActiveLKRow.FundingDsc = tblFunding.FundingDsc
-                ' Stepping forward and back leaves the position where it was but refreshes the
-                ' edited row.
+                ' Stepping forward and back refreshes the edited row. On the last row the forward
+                ' step stays put and the back step leaves it, so the position is put back after.
+                Dim LKpos As Integer = LKbm.Position
                 LKbm.Position = LKbm.Position + 1
                 LKbm.Position = LKbm.Position - 1
+                LKbm.Position = LKpos
             End If
 
             Using tblData As New Funding(CoreV4.Common.ConnectionKey)
