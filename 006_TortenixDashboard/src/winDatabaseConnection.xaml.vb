@@ -103,6 +103,7 @@ Public Class winDatabaseConnection
             Case 2  'Cloud
                 Dim ConnectionID As Integer = ValidateConnectionID(txtCloudConnectionID.Text)
                 If Not ConnectionID = 0 Then
+                    btnOK.IsEnabled = False
                     lblConnecting.Visibility = Windows.Visibility.Visible
                     pbConnecting.Visibility = Windows.Visibility.Visible
 
@@ -445,6 +446,7 @@ Public Class winDatabaseConnection
     End Sub
 
     Private Sub bwCloudConnect_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs)
+        btnOK.IsEnabled = True
         lblConnecting.Visibility = Windows.Visibility.Collapsed
         pbConnecting.Visibility = Windows.Visibility.Collapsed
         If TypeOf e.Result Is Exception Then
