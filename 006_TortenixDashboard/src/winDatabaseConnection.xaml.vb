@@ -523,8 +523,8 @@ Public Class winDatabaseConnection
         btnOK.IsEnabled = True
         lblConnecting.Visibility = Windows.Visibility.Collapsed
         pbConnecting.Visibility = Windows.Visibility.Collapsed
-        If TypeOf e.Result Is Exception Then
-            CoreFunctions.ShowErrorMessage(DirectCast(e.Result, Exception).Message, "Test SQL Connection")
+        If e.Error IsNot Nothing OrElse TypeOf e.Result Is Exception Then
+            CoreFunctions.ShowErrorMessage(If(e.Error, DirectCast(e.Result, Exception)).Message, "Test SQL Connection")
         Else
             ' On success e.Result is Nothing, and CStr(Nothing) is "", so only "Connection
             ' Successful" shows.
