@@ -33,9 +33,9 @@ Public Class LKActivityCategoryViewModelCollection
                     ' This is a case-insensitive prefix match, because both sides are lowered.
                     ' With filter "sp", both "Sports" and "SPANISH" match. Take runs after
                     ' Where, so with LookupTakeNo = 20 at most 20 matches come back.
-                    Return vmLK.Where(Function(x) x.ActivityCategoryDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                    Return vmLK.Where(Function(x) If(x.ActivityCategoryDsc, "").ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
                 Else
-                    Return vmLK.Where(Function(x) x.ActivityCategoryDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
+                    Return vmLK.Where(Function(x) If(x.ActivityCategoryDsc, "").ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
                 End If
             Catch ex As Exception
             Finally
