@@ -439,9 +439,9 @@ Public Class ActivityLevelViewModel
             ' the record whatever the sync call returns.
             Dim vmLK As LKActivityLevelViewModel = Nothing
             Dim LK As LKActivityLevelModel = Nothing
-            If LKActivityLevelViewModelCollection IsNot Nothing Then
+            If LKActivityLevelViewModelCollection IsNot Nothing AndAlso LKActivityLevelViewModelCollection.vmLK IsNot Nothing Then
                 vmLK = LKActivityLevelViewModelCollection.vmLK.Where(Function(item) item.ID = ActivityLevel).FirstOrDefault
-                LK = vmLK.LKActivityLevelModel
+                LK = vmLK?.LKActivityLevelModel
                 LKActivityLevelViewModelCollection.vmLK.Remove(vmLK)
             End If
 
