@@ -500,7 +500,7 @@ Public Class ActivityGroupViewModel
 
             If LKActivityGroupViewModelCollection IsNot Nothing Then
                 collectionLK = LKActivityGroupViewModelCollection.vmLK.Where(Function(lk) lk.ID = Me.ActivityGroup).FirstOrDefault
-                lkModel = collectionLK.LKActivityGroupModel
+                lkModel = If(collectionLK Is Nothing, Nothing, collectionLK.LKActivityGroupModel)
                 LKActivityGroupViewModelCollection.vmLK.Remove(collectionLK)
             End If
 
