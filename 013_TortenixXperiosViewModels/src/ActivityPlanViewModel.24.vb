@@ -111,10 +111,10 @@ Partial Public Class ActivityPlanViewModel
                     CurrentActivityPlanYear_Status = ActivityPlanDairySummaryModel.Status
 
 
-                    ' Day name and number come from StartDateTime as stored. Only Time below is
-                    ' converted to local time. DayNo follows DayOfWeek, where Sunday is 0.
-                    DayName = Globalization.CultureInfo.CurrentCulture.DateTimeFormat.GetAbbreviatedDayName(Globalization.CultureInfo.CurrentCulture.Calendar.GetDayOfWeek(ActivityPlanDairySummaryModel.StartDateTime))
-                    DayNo = CInt(ActivityPlanDairySummaryModel.StartDateTime.DayOfWeek)
+                    ' Day name, day number and Time all come from StartDateTime converted to
+                    ' local time. DayNo follows DayOfWeek, where Sunday is 0.
+                    DayName = Globalization.CultureInfo.CurrentCulture.DateTimeFormat.GetAbbreviatedDayName(Globalization.CultureInfo.CurrentCulture.Calendar.GetDayOfWeek(ActivityPlanDairySummaryModel.StartDateTime.ToLocalTime))
+                    DayNo = CInt(ActivityPlanDairySummaryModel.StartDateTime.ToLocalTime.DayOfWeek)
                     ' "hh" is the 12-hour clock and "tt" adds the AM/PM mark, so 14:30 shows as
                     ' "02:30 PM".
                     Time = ActivityPlanDairySummaryModel.StartDateTime.ToLocalTime.ToString("hh:mm tt")
