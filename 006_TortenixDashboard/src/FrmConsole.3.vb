@@ -94,6 +94,7 @@ Partial Friend Class frmConsole
                     Case "AboutTortenix"
                         Dim FrmAbout As New frmAbout
                         FrmAbout.ShowDialog()
+                        FrmAbout.Dispose()
                     Case "SupportTicket"
                         TortenixUpdateInstance.DisplaySupportTickets()
                     Case "Quit"

@@ -186,6 +186,7 @@ Public Class frmProcessBase
                 Case "AboutTortenix"
                     Dim frmAbout As New frmAbout()
                     frmAbout.ShowDialog()
+                    frmAbout.Dispose()
 
                 Case "Quit"
                     Me.Close()
