@@ -70,11 +70,9 @@ Partial Public Class frmResourceApplication
 
             'A parameter allows to select the month start of the school year.
             m_AcademicYearFromDate = New Date(swYear, ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).StartAcademicYearMonth, 1)
-            ' The year ends on the last day of the month before the start month, in the following
-            ' year. With a start month of 9 and swYear Y, this gives 1 September Y to 30 August...
-            ' no: 31 August Y+1, since DaysInMonth supplies 31. StartAcademicYearMonth must be 2
-            ' to 12 here, because a value of 1 makes the month argument 0 and New Date throws.
-            m_AcademicYearToDate = New Date(swYear + 1, ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).StartAcademicYearMonth - 1, Date.DaysInMonth(swYear + 1, ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).StartAcademicYearMonth - 1))
+            ' The year ends on the last day of the month before the start month, one year after
+            ' the start date. With a start month of 9 and swYear Y, this gives 31 August Y+1.
+            m_AcademicYearToDate = m_AcademicYearFromDate.AddYears(1).AddDays(-1)
 
             ' Disable buttons as the data defining the tyoe of activity cannot be changed
             chkReceiptRequired.Enabled = False
@@ -110,8 +108,10 @@ Partial Public Class frmResourceApplication
                     txtPayerAddress.Text = ""
                 End If
 
-                txtPayerName.Text = ""
-                txtPayerAddress.Text = ""
+                If swDebtor Is Nothing Then
+                    txtPayerName.Text = ""
+                    txtPayerAddress.Text = ""
+                End If
 
                 ' Get receipt details if activity has been paid for
                 If .ReceiptNo <> 0 Then
@@ -129,6 +129,7 @@ Partial Public Class frmResourceApplication
                     Else
                         ' Activity has been reversed
                         .ReceiptID = Nothing
+                        .ReceiptNo = 0
                         .ReceiptLineNo = 0
                     End If
                 End If
@@ -397,14 +398,15 @@ Partial Public Class frmResourceApplication
             If Not frReCalculatePending Then
                 m_ReCalculatePending = True
             End If
-            'Find which academic year the start date falls into (assume start month <= 9 !!)
-            Dim swYear As Short = IIf(dtStartDate.Value.Month >= 9, dtStartDate.Value.Year, dtStartDate.Value.Year - 1)
+            'Find which academic year the start date falls into, using the start month parameter
+            Dim swStartMonth As Integer = ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).StartAcademicYearMonth
+            Dim swYear As Short = IIf(dtStartDate.Value.Month >= swStartMonth, dtStartDate.Value.Year, dtStartDate.Value.Year - 1)
             'Use this year if not told otherwise
-            If m_AcademicYearFromDate <> New Date(swYear, 9, 1) Then
+            If m_AcademicYearFromDate <> New Date(swYear, swStartMonth, 1) Then
                 ' Both bounds are reset only when the year changes. Moving the date within the
                 ' same year leaves them as they were.
-                m_AcademicYearFromDate = New Date(swYear, 9, 1)
-                m_AcademicYearToDate = New Date(swYear + 1, 8, 31)
+                m_AcademicYearFromDate = New Date(swYear, swStartMonth, 1)
+                m_AcademicYearToDate = New Date(swYear, swStartMonth, 1).AddYears(1).AddDays(-1)
             End If
         Catch ex As Exception
             Throw

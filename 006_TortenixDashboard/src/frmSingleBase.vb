@@ -271,6 +271,7 @@ Public Class frmSingleBase
                 Case "AboutTortenix"
                     Dim frm As New frmAbout()
                     frm.ShowDialog()
+                    frm.Dispose()
                 Case "SaveAndClose"
                     'This is set in the form to be as follows:
                     ' at the end either
@@ -282,7 +283,10 @@ Public Class frmSingleBase
                     If UpdateOK() Then Me.Close()
                 Case "Quit"
                     Me.ProcessTabKey(True)
-                    If RequestUpdate() Then Me.Close()
+                    If RequestUpdate() Then
+                        Modified = False
+                        Me.Close()
+                    End If
                 Case "Undo"
                     ClearForm()
 
@@ -307,7 +311,7 @@ Public Class frmSingleBase
 #Region "RibbonControl"
     Public Function getRibbonTab(ByVal key As String) As Infragistics.Win.UltraWinToolbars.RibbonTab
 
-        If tbSingleBase.Ribbon.Tabs(key) IsNot Nothing Then
+        If tbSingleBase.Ribbon.Tabs.Exists(key) Then
             Return tbSingleBase.Ribbon.Tabs(key)
         Else
             ' The caller gets Nothing after the message and must check for it.
