@@ -155,13 +155,10 @@ Public Class frmRegisterKey
 
                 ' Stepping off the current row and back makes the lookup list show the values
                 ' copied above.
-                Dim CurPos As Integer = LKbm.Position
-                If CurPos < LKbm.Count - 1 Then
-                    LKbm.Position = CurPos + 1
-                Else
-                    LKbm.Position = CurPos - 1
-                End If
-                LKbm.Position = CurPos
+                Dim LKpos As Integer = LKbm.Position
+                LKbm.Position = LKbm.Position + 1
+                LKbm.Position = LKbm.Position - 1
+                LKbm.Position = LKpos
             End If
 
             Using rk As New RegisterKey(ConnectionKey)
