@@ -441,9 +441,8 @@ Partial Public Class frmExtractTeacher
             ' The start is built as text from the chosen date and the time, then parsed back with
             ' the current culture, and the end adds the minutes to it. For example, 10:00 plus 90
             ' minutes gives AvailableTo at 11:30 on the chosen date.
-            Dim fromTime As Date = DateTime.Parse(dte.Date & " " & tme)
-            dto.AvailableFrom = fromTime
-            dto.AvailableTo = fromTime.AddMinutes(mins)
+            dto.AvailableFrom = DateTime.Parse(dte.Date & " " & tme)
+            dto.AvailableTo = dto.AvailableFrom.Value.AddMinutes(mins)
         End If
 
         Dim ret As New Tortenix.DataObject.dtoExtactResult

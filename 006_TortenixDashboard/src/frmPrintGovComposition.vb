@@ -27,7 +27,7 @@ Public Class frmPrintGovComposition
 
         Dim r As New Report(System.Reflection.Assembly.GetExecutingAssembly, "GovComposition")
         If chkSchool.Checked Then
-            r.ReportSQLCommand.Parameters.AddWithValue("@School", If(cbxSchool.Value, CObj(Guid.Empty)))
+            r.ReportSQLCommand.Parameters.AddWithValue("@School", If(cbxSchool.Value, Guid.Empty))
         Else
             ' Guid.Empty keeps @School present when no single school is chosen.
             r.ReportSQLCommand.Parameters.AddWithValue("@School", Guid.Empty)

@@ -10,7 +10,7 @@ Partial Public Class frmPupilApplication
     Private Sub DisplayApplication()
         ' A null or empty rate gives a duration of 0 and leaves m_CreditBased at its previous
         ' value.
-        Dim mActivityRateValue As Object = If(Me.isNewApplication, cbxActivityRate.Value, CObj(m_tblPupilApplication.TuitionActivityRate))
+        Dim mActivityRateValue As Object = If(Me.isNewApplication, cbxActivityRate.Value, m_tblPupilApplication.TuitionActivityRate)
         If mActivityRateValue IsNot Nothing AndAlso CType(mActivityRateValue, Guid) <> Guid.Empty Then
             Dim mTblActivityRate As tblActivityRate
 

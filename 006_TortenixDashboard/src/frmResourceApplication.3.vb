@@ -406,7 +406,7 @@ Partial Public Class frmResourceApplication
                 ' Both bounds are reset only when the year changes. Moving the date within the
                 ' same year leaves them as they were.
                 m_AcademicYearFromDate = New Date(swYear, swStartMonth, 1)
-                m_AcademicYearToDate = New Date(swYear, swStartMonth, 1).AddYears(1).AddDays(-1)
+                m_AcademicYearToDate = m_AcademicYearFromDate.AddYears(1).AddDays(-1)
             End If
         Catch ex As Exception
             Throw

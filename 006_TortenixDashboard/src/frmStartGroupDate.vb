@@ -18,7 +18,7 @@ Public Class frmStartGroupDate
 
         ' StartDate is written only on OK with a date entered; otherwise the caller's value
         ' is left as it was.
-        If Me.DialogResult = DialogResult.OK AndAlso Not IsNothing(dtpStartDate.Value) AndAlso Not IsDBNull(dtpStartDate.Value) Then
+        If Me.DialogResult = DialogResult.OK AndAlso dtpStartDate.Value IsNot Nothing AndAlso Not IsDBNull(dtpStartDate.Value) Then
             StartDate = CDate(dtpStartDate.Value)
         End If
 

@@ -577,7 +577,7 @@ Public Class frmUserField
     Private Sub dgUserFields_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles dgUserFields.KeyDown
         Dim Grid As UltraGrid = sender
         Dim Cell As UltraGridCell = Grid.ActiveCell
-        Dim Column As UltraGridColumn = If(Cell Is Nothing, Nothing, Cell.Column)
+        Dim Column As UltraGridColumn = Cell?.Column
 
         NumberEntered = True
         If Cell Is Nothing Then Exit Sub

@@ -360,8 +360,7 @@ Public Class winDatabaseConnection
         btnOK.IsEnabled = True
         txtCloudRegisterPleaseWait.Visibility = Windows.Visibility.Collapsed
         If e.Error IsNot Nothing OrElse TypeOf e.Result Is Exception Then
-            Dim FailReason As Exception = If(e.Error, DirectCast(e.Result, Exception))
-            CoreFunctions.ShowErrorMessage(String.Format("Please contact Tortenix Support (support@vendor.example) - Database creation failed with error:{0}", FailReason.Message), "Cloud Registration")
+            CoreFunctions.ShowErrorMessage(String.Format("Please contact Tortenix Support (support@vendor.example) - Database creation failed with error:{0}", If(e.Error, DirectCast(e.Result, Exception)).Message), "Cloud Registration")
         Else
             Dim NewConnection As Connection = CType(e.Result, Connection)
 
@@ -584,7 +583,8 @@ Public Class winDatabaseConnection
         If tcDisplay.SelectedIndex = 1 Then
             If CoreFunctions.IsRunningOnTortenixMachine() Then
                 txtSQLServer.Text = "fileserver01.example"
-                ' The database is renamed only when Params(1) is an integer. "42" becomes "Tortenix_0042".
+                ' The database is renamed only when Params(1) is an integer. "42" becomes
+                ' "Tortenix_0042".
                 Dim DatabaseNo As Integer
                 If Integer.TryParse(Params(1), DatabaseNo) Then txtSQLDatabase.Text = String.Format("Tortenix_{0:0000}", DatabaseNo)
                 txtSQLLogin.Text = "tortenix"
