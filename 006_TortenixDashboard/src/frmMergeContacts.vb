@@ -239,8 +239,7 @@ Public Class frmMergeContacts
             Close()
         Else
             ListOfMatches = listReplyContext.ObjectList
-            ' With an empty list, the handler stops after Close. LoadCurrentContact does nothing
-            ' when the list is empty.
+            ' With an empty list, the handler stops after Close.
             If ListOfMatches.Count = 0 Then
                 ShowMessage("No Contacts to Merge", "Contact Merge")
                 Close()

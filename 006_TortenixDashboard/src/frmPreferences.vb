@@ -108,7 +108,7 @@ Public Class frmPreferences
             Common.CurrenttblUser.ShowSoftwareUpdateMessage = rdoShowSoftwareUpdate.Checked
             Common.CurrenttblUser.CheckSpellingOnNotes = Me.chkCheckSpellingOnNotesLeave.Checked
 
-            ' DoWork reads the first selected item, so the worker starts only when a style is
+            ' DoWork is given the first selected item's key, so the worker starts only when a style is
             ' selected and it differs from the stored theme.
             If Me.lstStyles.SelectedItems.Count > 0 Then
                 If Common.CurrenttblUser.Theme <> Me.lstStyles.SelectedItems(0).Key AndAlso Common.CurrenttblUser.Theme <> Mid(Me.lstStyles.SelectedItems(0).Key, 9, Me.lstStyles.SelectedItems(0).Key.IndexOf(".") - 8) Then

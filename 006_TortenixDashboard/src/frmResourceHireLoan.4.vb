@@ -296,8 +296,8 @@ Partial Public Class frmResourceHireLoan
                 ' Every assignment is compared with every other across all requirements, so
                 ' one resource used under two requirements is still checked. An assignment
                 ' paired with itself never matches, because each branch needs a strict date
-                ' comparison or two separate assignments. If any compared date is Nothing, the comparison gives Nothing,
-                ' which If treats as false, so that branch is skipped.
+                ' comparison or two separate assignments. If any compared date is Nothing, the
+                ' comparison gives Nothing, which If treats as false, so that branch is skipped.
                 For Each objAssignment In tblResourceHireLoan.tblResourceHireLoanRequirements.
                 SelectMany(Function(O) O.tblResourceHireLoanAssignments)
 

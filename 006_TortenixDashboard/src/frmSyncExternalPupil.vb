@@ -37,7 +37,8 @@ Public Class frmSyncExternalPupil
                 Application.DoEvents()
             Next
 
-            ' syncCount now holds the first start past the end, for example 300 for 250 IDs, so the final status uses the list count.
+            ' syncCount now holds the first start past the end, for example 300 for 250 IDs, so
+            ' the final status uses the list count.
             Me.setProgressValue(pupilIDList.Count)
             Me.setStatusText($"Syncing External Pupils {pupilIDList.Count}/{pupilIDList.Count}")
             Application.DoEvents()
