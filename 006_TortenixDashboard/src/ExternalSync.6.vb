@@ -368,7 +368,7 @@ Partial Public Class ExternalSync
     End Sub
 
     ' Quotes a comma-separated field when it holds a comma, quote or line break
-    Private Function CsvField(ByVal value As String) As String
+    Friend Shared Function CsvField(ByVal value As String) As String
         If value Is Nothing Then Return ""
         If value.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) > -1 Then
             Return """" & value.Replace("""", """""") & """"

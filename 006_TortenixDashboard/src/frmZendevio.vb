@@ -95,13 +95,13 @@ Public Class frmZendevio
 
                     ' Fields follow the header order. A field holding a comma, quote or line break
                     ' is quoted; the rest are written as they are.
-                    sb.Append(CsvField(sc.FirstName))
+                    sb.Append(ExternalSync.CsvField(sc.FirstName))
                     sb.Append(",")
-                    sb.Append(CsvField(sc.LastName))
+                    sb.Append(ExternalSync.CsvField(sc.LastName))
                     sb.Append(",")
-                    sb.Append(CsvField(sc.Email))
+                    sb.Append(ExternalSync.CsvField(sc.Email))
                     sb.Append(",")
-                    sb.Append(CsvField(sc.Gender))
+                    sb.Append(ExternalSync.CsvField(sc.Gender))
                     sb.AppendLine("")
                 End If
 
@@ -123,10 +123,5 @@ Public Class frmZendevio
 
         ' Cancelling the dialog also returns True, with no file written.
         Return True
-    End Function
-
-    Private Shared Function CsvField(value As String) As String
-        If value Is Nothing OrElse value.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then Return value
-        Return """" & value.Replace("""", """""") & """"
     End Function
 End Class
