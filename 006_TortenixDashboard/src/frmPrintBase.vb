@@ -30,9 +30,9 @@ Public Class frmPrintBase
             Return Me.m_ProgressMaximum
         End Get
         Set(ByVal value As Integer)
-            ' m_ProgressMaximum only records values set through this property;
-            ' ReportDocument_Progress writes the bar's maximum directly, so the two can differ.
-            If Me.m_ProgressMaximum <> value OrElse StatusBar.Panels(1).ProgressBarInfo.Maximum <> value Then
+            ' ReportDocument_Progress writes the bar's maximum directly and keeps
+            ' m_ProgressMaximum in step with it.
+            If Me.m_ProgressMaximum <> value Then
                 Me.m_ProgressMaximum = value
                 If Not Me.StatusBar.IsDisposed Then
                     StatusBar.Panels(1).ProgressBarInfo.Maximum = value
@@ -264,12 +264,14 @@ Public Class frmPrintBase
             Case 1
                 StatusBar.Panels(1).ProgressBarInfo.Minimum = 0
                 StatusBar.Panels(1).ProgressBarInfo.Maximum = 100
+                Me.m_ProgressMaximum = 100
                 StatusBar.Panels(0).Text = "Analysing Data"
                 StatusBar.Panels(1).Visible = True
                 StatusBar.Panels(1).ProgressBarInfo.Value = e.StagePercentage
             Case 2
                 StatusBar.Panels(1).ProgressBarInfo.Minimum = 0
                 StatusBar.Panels(1).ProgressBarInfo.Maximum = 100
+                Me.m_ProgressMaximum = 100
                 StatusBar.Panels(0).Text = "Creating Document"
                 StatusBar.Panels(1).Visible = True
                 StatusBar.Panels(1).ProgressBarInfo.Value = e.StagePercentage
