@@ -35,7 +35,7 @@ Public Class frmPreferences
             Dim item As UltraListViewItem = Me.lstStyles.Items.Add(File.Name, Mid(File.Name, 8))
 
             item.Appearance.Image = StyleManager.GetTortenixImage(System.IO.Path.GetFileNameWithoutExtension(File.FullName))
-            If Common.CurrenttblUser.Theme = File.Name OrElse Common.CurrenttblUser.Theme = Mid(File.Name, 9, File.Name.IndexOf(".") - 8) Then Me.lstStyles.SelectedItems.Add(item)
+            If Common.CurrenttblUser.Theme = File.Name OrElse "Tortenix" & Common.CurrenttblUser.Theme & ".isl" = File.Name Then Me.lstStyles.SelectedItems.Add(item)
         Next
 
         ' Only the Show button is set. When the value is false, the Hide button keeps its designer
@@ -111,7 +111,7 @@ Public Class frmPreferences
             ' DoWork is given the first selected item's key, so the worker starts only when a style is
             ' selected and it differs from the stored theme.
             If Me.lstStyles.SelectedItems.Count > 0 Then
-                If Common.CurrenttblUser.Theme <> Me.lstStyles.SelectedItems(0).Key AndAlso Common.CurrenttblUser.Theme <> Mid(Me.lstStyles.SelectedItems(0).Key, 9, Me.lstStyles.SelectedItems(0).Key.IndexOf(".") - 8) Then
+                If Common.CurrenttblUser.Theme <> Me.lstStyles.SelectedItems(0).Key AndAlso "Tortenix" & Common.CurrenttblUser.Theme & ".isl" <> Me.lstStyles.SelectedItems(0).Key Then
                     Me.LoadingCircleActive = True
                     Me.RecordStatusText = "Loading selected colours - Please wait..........."
                     BackgroundWorker1.RunWorkerAsync(Me.lstStyles.SelectedItems(0).Key)
