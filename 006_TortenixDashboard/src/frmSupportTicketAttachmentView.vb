@@ -123,7 +123,7 @@ Public Class frmSupportTicketAttachmentView
               f.Close()
 
             Catch ex As Exception
-              MessageBox.Show(ex.Message, "Save Attachment", MessageBoxButtons.OK, MessageBoxIcon.Error)
+              CoreV4.CoreFunctions.ShowErrorMessage(ex.Message, "Save Attachment")
             Finally
               If f IsNot Nothing Then
                 f.Close()

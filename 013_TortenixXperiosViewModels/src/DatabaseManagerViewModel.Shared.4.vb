@@ -301,7 +301,7 @@ Partial Public MustInherit Class DatabaseManagerViewModel
                             ' the error is logged, the remaining deletes are skipped and
                             ' ReplyContext is marked as failed.
                             If DeleteReplyContext.ErrorContext.Message.Contains("no such table") Then Continue For
-                            ReplyContext.SetError("Sync - Delete Section", New Exception(DeleteReplyContext.ErrorContext.Message), "PerformSyncAsync", "")
+                            ReplyContext.SetError("Sync - Delete Section", DeleteReplyContext)
                             Exit For
                         End If
                     Catch ex As Exception

@@ -301,9 +301,10 @@ Public Class ucSaveDefinitionAs
                 ' "c:\src\tortenix.framework\bin" gives "c:\src\Tortenix.Framework". If the text
                 ' is absent, the dialog starts in the assembly's folder.
                 Dim dirInsight As String = Path.GetDirectoryName(asbCurrent.Location).ToLower
+                Dim FrameworkIndex As Integer = dirInsight.LastIndexOf("\tortenix.framework")
                 Dim dirFramework As String = dirInsight
-                If dirInsight.LastIndexOf("\tortenix.framework") >= 0 Then
-                    dirFramework = Mid(dirInsight, 1, dirInsight.LastIndexOf("\tortenix.framework")) & "\Tortenix.Framework"
+                If FrameworkIndex >= 0 Then
+                    dirFramework = Mid(dirInsight, 1, FrameworkIndex) & "\Tortenix.Framework"
                 End If
                 fd.InitialDirectory = dirFramework
                 fd.FileName = DefinitionName & ".rptx"
