@@ -69,6 +69,7 @@ Partial Public Class ActivityPlanViewModelCollection
             ' If the year lookup fails, no academic year or terms are selected and
             ' SelectedAction is not invoked.
             If Not ReplyContext.Success Then
+                CurrentlyLoadingDetailForActivityPlan = Nothing
                 Return
             End If
 
