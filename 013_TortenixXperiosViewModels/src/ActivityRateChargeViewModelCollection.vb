@@ -314,7 +314,9 @@ Public Class ActivityRateChargeViewModelCollection
         Return ServerLKModelReply.ToServerReplyContext
       Else
         For Each ResultModel In ServerLKModelReply.ModelList
-          Dim DataLoadReply = Await New ActivityRateChargeViewModel(Me, True, Nothing, New LKActivityRateChargeViewModel With {.LKActivityRateChargeModel = ResultModel}).InitialiseDataloadAsync
+          If ClearList OrElse Not (From x In VmList Where x.ActivityRateCharge = ResultModel.ActivityRateCharge).Any Then
+            Dim DataLoadReply = Await New ActivityRateChargeViewModel(Me, True, Nothing, New LKActivityRateChargeViewModel With {.LKActivityRateChargeModel = ResultModel}).InitialiseDataloadAsync
+          End If
         Next
       End If
     End Using
