@@ -642,8 +642,8 @@ Partial Public Class ActivityRateLanguageViewModel
     Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
         If LookupsLoaded = False Then
             ' The flag is set before the first await, so a second call made while this one is
-            ' still loading skips the fetch. A failed fetch also leaves it True, so lookups are
-            ' not retried.
+            ' still loading skips the fetch. A failed fetch sets it back to False, so lookups are
+            ' retried on a later call.
             LookupsLoaded = True
 
             ' ConfigureAwait(False) lets the rest of this method run off the calling thread, so
@@ -663,14 +663,15 @@ Partial Public Class ActivityRateLanguageViewModel
                 ' A failed lookup leaves an empty list, not Nothing. AvailableLanguageLK then
                 ' filters that empty list instead of returning Nothing.
                 LanguageLK = New List(Of LKLanguageViewModel)
+                LookupsLoaded = False
             End If
             RaisePropertyChanged("AvailableLanguageLK")
             RaisePropertyChanged("Language_DisplayName")
         End If
 
         ' This runs on every call, even when the lookups were already loaded, and the method
-        ' always returns True.
+        ' returns False when the lookup fetch failed.
         Await LoadLookupsCompletedAsync()
-        Return True
+        Return LookupsLoaded
     End Function
 End Class
