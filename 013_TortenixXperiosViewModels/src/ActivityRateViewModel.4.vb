@@ -52,7 +52,7 @@ Partial Public Class ActivityRateViewModel
                 Case NameOf(BandTimeEquivType)
                     Select Case ActivityRateType
                         Case "D"
-                            Return If(ActivityPlanType = "I", TortenixCoreEnums.CheckVisibilityEnum.Show, TortenixCoreEnums.CheckVisibilityEnum.Hide)
+                            Return If(ActivityPlanType = "I", TortenixCoreEnums.CheckVisibilityEnum.Hide, TortenixCoreEnums.CheckVisibilityEnum.Show)
                         Case Else
                             Return TortenixCoreEnums.CheckVisibilityEnum.Hide
                     End Select
@@ -202,6 +202,9 @@ Partial Public Class ActivityRateViewModel
                 RaisePropertyChanged("ActivityPlanType_Visible")
                 RaisePropertyChanged("Duration_Visible")
                 RaisePropertyChanged("ContactTimeEquiv_Visible")
+                RaisePropertyChanged("ContactTimeBand1Pupils_Visible")
+                RaisePropertyChanged("ContactTimeBand1Duration_Visible")
+                RaisePropertyChanged("ContactTimeBand2Duration_Visible")
                 RaisePropertyChanged("ChargePerTerm_Visible")
                 RaisePropertyChanged("ChargePerYear_Visible")
                 RaisePropertyChanged("ChargePerHour_Visible")
@@ -233,6 +236,11 @@ Partial Public Class ActivityRateViewModel
                     BandTimeEquivType = False
                     ContactTimeEquiv = Duration
                 End If
+                RaisePropertyChanged("BandTimeEquivType_Visible")
+                RaisePropertyChanged("ContactTimeEquiv_Visible")
+                RaisePropertyChanged("ContactTimeBand1Pupils_Visible")
+                RaisePropertyChanged("ContactTimeBand1Duration_Visible")
+                RaisePropertyChanged("ContactTimeBand2Duration_Visible")
             Case NameOf(Duration)
                 ' This keeps ContactTimeEquiv equal to Duration while type "D" with plan "I"
                 ' holds. Under any other combination, ContactTimeEquiv is left as the user set it.
