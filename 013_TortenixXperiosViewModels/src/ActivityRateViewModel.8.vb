@@ -34,7 +34,7 @@ Partial Public Class ActivityRateViewModel
             Case "RefreshTranslation"
                 Dim srl As ServerReplyContext = Await Me.SyncTranslationsAsync()
 
-                rc = New CommandReplyContext(True)
+                rc = srl.ToCommandReplyContext(True)
 
             Case "AddCharge"
                 ' The base class handles AddCharge first. Years are added only if it reports the
