@@ -81,12 +81,14 @@ Partial Public Class ActivityRateViewModel
                             ' already excludes the current language.
                             mLanguageModel = mTempList.Where(Function(x) x.Language = mItemViewModel.Language).FirstOrDefault
 
-                            Dim mResult1 As ServerObjectReplyContext(Of String) = Await mTranslationsDataProxy.TranslateTextAsync(mLanguageModel.LanguageCode, Me.ActivityRateDsc)
-                            If Not mResult1.Success Then
-                                Return mResult1.ToServerReplyContext
-                            End If
+                            If mLanguageModel IsNot Nothing Then
+                                Dim mResult1 As ServerObjectReplyContext(Of String) = Await mTranslationsDataProxy.TranslateTextAsync(mLanguageModel.LanguageCode, Me.ActivityRateDsc)
+                                If Not mResult1.Success Then
+                                    Return mResult1.ToServerReplyContext
+                                End If
 
-                            mItemViewModel.ActivityRateDsc = mResult1.ReplyObject
+                                mItemViewModel.ActivityRateDsc = mResult1.ReplyObject
+                            End If
                         End Using
 
                         mProgress.IncrementProgress(1)
