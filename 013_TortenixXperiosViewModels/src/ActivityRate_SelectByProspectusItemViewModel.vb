@@ -104,8 +104,6 @@ Public Class ActivityRate_SelectByProspectusItemViewModel
             Dim FValue As Boolean = Me.ActivityRate.HasValue
             If value = False Then
                 Me.ActivityRate = Nothing
-            Else
-                Me.ActivityRate = Nothing
             End If
             Me.RaisePropertyChanged("ActivityRate_IsChecked")
             Me.RaisePropertyChanged("ActivityRate_Visible")
