@@ -486,6 +486,7 @@ Public ReadOnly Property AbbrvDsc() As String
 				If Me.ItemModel.IsAddedOrModifiedOrDeleted Then
 
 					RepCon = await BeforeUpdateUserCodeAsync()
+					If Not RepCon.Success Then Return RepCon
 
 					' UpdateStages counts the stage before the proxy call, and UpdateProgress
 					' advances after it whether the call succeeded or not.
@@ -592,8 +593,10 @@ Public ReadOnly Property AbbrvDsc() As String
 		ElseIf ItemModel.WasDeleted Then
 			'delete from the LK 
 			Dim LKVM As LKActivitySectionViewModel = Nothing
-			If LKActivitySectionViewModelCollection IsNot Nothing Then
+			If LKActivitySectionViewModelCollection IsNot Nothing AndAlso LKActivitySectionViewModelCollection.VMLK IsNot Nothing Then
 				LKVM = LKActivitySectionViewModelCollection.VMLK.FirstOrDefault(Function(a) a.GetValue(Of Guid)("ID") = Me.ActivitySection)
+			End If
+			If LKVM IsNot Nothing Then
 				Dim LKModel As LKActivitySectionModel = LKVM.LKActivitySectionModel
 				LKActivitySectionViewModelCollection.VMLK.Remove(LKVM)
 				' After the removal, an empty filtered list clears the current lookup;
