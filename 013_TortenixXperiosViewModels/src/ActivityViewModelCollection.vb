@@ -162,7 +162,7 @@ Partial Public Class PupilActivityViewModelCollection
 
   Else
 
-   objServerLKModelListReplyContext.SetError(objServerLKModelListReplyContext.ErrorContext, "")
+   objServerObjectReplyContext.SetError(objServerLKModelListReplyContext.ErrorContext, "")
 
   End If
 
