@@ -734,8 +734,6 @@ Public Property AssociatedHireID_IsChecked() As Boolean
     Dim OldValue = AssociatedHireID.HasValue
     If Not value Then
       AssociatedHireID = Nothing
-    Else
-      AssociatedHireID = Nothing
     End If
     Me.RaisePropertyChanged("AssociatedHireID_IsChecked")
     Me.RaisePropertyChanged("AssociatedHireID_Visible")
