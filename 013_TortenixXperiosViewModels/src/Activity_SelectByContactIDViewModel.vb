@@ -899,10 +899,9 @@ Inherits ListItemBaseViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.HideIfEmpty
                     If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnlyView Then
-                        ' Comparing a null Integer? to 0 gives Nothing, which If treats as False.
-                        ' So under HideIfEmpty in ReadOnlyView, a null HireAvailable stays visible
-                        ' and only an actual 0 hides the field.
-                        If Me.HireAvailable = 0 Then Return False Else Return True
+                        ' A null HireAvailable and a stored 0 both count as empty and hide the
+                        ' field in ReadOnlyView under HideIfEmpty.
+                        If Me.HireAvailable.GetValueOrDefault() = 0 Then Return False Else Return True
                     Else
                         Return True
                     End If
