@@ -1160,6 +1160,8 @@ Public Class Activity_SelectWaitingApplicationsByContactViewModel
 
             Dim bCurrent As Boolean = HireAvailable IsNot Nothing
 
+            If Not value Then HireAvailable = Nothing
+
             RaisePropertyChanged("HireAvailable_IsChecked")
             RaisePropertyChanged("HireAvailable_Visible")
             PropertyModified("HireAvailable_IsChecked", bCurrent, True)
@@ -1265,6 +1267,8 @@ Public Class Activity_SelectWaitingApplicationsByContactViewModel
         Set(value As Boolean)
 
             Dim bCurrent As Boolean = InvoiceTransID IsNot Nothing
+
+            If Not value Then InvoiceTransID = Nothing
 
             RaisePropertyChanged("InvoiceTransID_IsChecked")
             RaisePropertyChanged("InvoiceTransID_Visible")
