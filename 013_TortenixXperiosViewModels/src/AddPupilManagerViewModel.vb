@@ -756,8 +756,8 @@ Partial Public Class AddPupilManagerViewModel
                 .ActivityPlanType = pupil.LessonType,
                 .ServiceType = ActivityPlanYearViewModel.ActivityPlanViewModel.ServiceType,
                 .ServiceTypeCategory = ServiceTypeCategoryEnum.SchoolBilledHours,
-                .ApplicationDateTime = DateTime.Now,
-                .StartDate = DateTime.Now,
+                .ApplicationDateTime = StartDate,
+                .StartDate = StartDate,
                 .AcceptedDate = StartDate,
                 .OfferDate = StartDate,
                 .Status = "A",
@@ -968,8 +968,8 @@ Partial Public Class AddPupilManagerViewModel
             ' Gender is matched by prefix, so a single letter such as "M" picks the first
             ' gender whose description starts with it, in GenderLK order. This searches the
             ' full GenderLK, not only the category 10 entries the picker offers.
-            ' String.StartsWith throws if the cell value is Nothing.
-            Dim iGender = GenderLK.Where(Function(x) x.GenderDsc.StartsWith(pupilWB.Gender)).FirstOrDefault
+            ' A blank cell matches no gender.
+            Dim iGender = If(String.IsNullOrEmpty(pupilWB.Gender), Nothing, GenderLK.Where(Function(x) x.GenderDsc.StartsWith(pupilWB.Gender)).FirstOrDefault)
             If iGender Is Nothing Then
                 pupil.Gender = AppGuid.Empty
             Else
@@ -1006,7 +1006,9 @@ Partial Public Class AddPupilManagerViewModel
         ' The list change is posted to the UI thread because rows may have been added after an
         ' await.
         Bootstrapper.UIThread_Context.Post(AddressOf MyBase.RaisePropertyChanged, "AddPupilList")
-        Await ImportSchoolBilledPupilsWBViewModel?.CheckForImportCompletedAsync()
+        If ImportSchoolBilledPupilsWBViewModel IsNot Nothing Then
+            Await ImportSchoolBilledPupilsWBViewModel.CheckForImportCompletedAsync()
+        End If
 
     End Sub
 
