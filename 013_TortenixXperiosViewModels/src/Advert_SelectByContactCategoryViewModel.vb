@@ -343,8 +343,6 @@ Partial Public Class Advert_SelectByContactCategoryViewModel
             Dim OldValue = ContactID IsNot Nothing
             If value = False Then
                 ContactID = Nothing
-            Else
-                ContactID = Nothing
             End If
             RaisePropertyChanged("ContactID_IsChecked")
             RaisePropertyChanged("ContactID_Visible")
