@@ -762,6 +762,7 @@ Public Class Advert_SelectCurrentViewModel
     RaisePropertyChanged("AdvertID_Visible")
     RaisePropertyChanged("AdvertTitle_Visible")
     RaisePropertyChanged("AdvertType_Visible")
+    RaisePropertyChanged("Archive_Visible")
     RaisePropertyChanged("ContactCategory_Visible")
     RaisePropertyChanged("ExpiresDate_Visible")
     RaisePropertyChanged("Link_Visible")
