@@ -635,7 +635,7 @@ Public Class ApplicationAuditionItemViewModel
       If ChangedFlag Then
         RaisePropertyChanged("ExamBoardGradeCurrentEstimate")
         RaisePropertyChanged("ExamBoardGradeCurrentEstimate_Visible")
-        RaisePropertyChanged("ExamBoardGradeCurrentEstimate_ExamBoardGradeCurrentEstimateLK")
+        RaisePropertyChanged("ExamBoardGradeCurrentEstimate_ExamBoardGradeLK")
       End If
       ItemModel.MarkAsModified()
       If Attached = True Then
