@@ -2115,7 +2115,7 @@ Public Class ApplicationConsentViewModel
             ' moves to the first available entry, or shows the message when there is none.
             If Not value Then
                 Me.RequestConnectionID = Nothing
-            ElseIf Me.AvailableRequestConnectionLK.Count = 0 Then
+            ElseIf Me.AvailableRequestConnectionLK Is Nothing OrElse Me.AvailableRequestConnectionLK.Count = 0 Then
                 ' With no entries only the message is shown and the ID stays as it was. The
                 ' notifications below still fire, so the box redraws from the unchanged ID and
                 ' can read back False.
@@ -2240,7 +2240,7 @@ Public Class ApplicationConsentViewModel
         Set(value As List(Of LKRequestConnectionViewModel))
             ' Writes only the private field. On an item with a parent collection, this
             ' assignment does not change what the getter returns.
-            If Me.ChangePropertyValue(m_RequestConnectionLK, value, "") Then RaisePropertyChanged("RequestConnection")
+            If Me.ChangePropertyValue(m_RequestConnectionLK, value, "") Then RaisePropertyChanged("RequestConnectionLK")
         End Set
     End Property
     Public ReadOnly Property AvailableRequestConnectionLK As List(Of LKRequestConnectionViewModel)
@@ -2279,6 +2279,7 @@ Public Class ApplicationConsentViewModel
             If (m_RequestConnectionID_RequestConnectionLK IsNot Nothing) AndAlso (m_RequestConnectionID_RequestConnectionLK.ID = RequestConnectionID) Then
                 ' do nothing - we already know the current record
             ElseIf ParentCollection IsNot Nothing Then
+                m_RequestConnectionID_RequestConnectionLK = Nothing
                 ' Linear search that stops at the first entry with a matching ID. If two
                 ' entries share an ID, the one earlier in the list wins.
                 For Each RecordLK As LKRequestConnectionViewModel In ParentCollection.RequestConnectionLK
@@ -2288,6 +2289,7 @@ Public Class ApplicationConsentViewModel
                     End If
                 Next
             Else
+                m_RequestConnectionID_RequestConnectionLK = Nothing
                 ' Same first-match search, over the item's own list. It is used only when the
                 ' item has no parent collection.
                 For Each RecordLK As LKRequestConnectionViewModel In RequestConnectionLK
@@ -4173,17 +4175,16 @@ Public Class ApplicationConsentViewModel
 
     ' Cache the lookup items at the root of this collection which will be passed down to child collections
     Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-        ' Runs once per instance. Later calls return True without contacting the server.
+        ' After a successful load, later calls return True without contacting the server.
         If LookupsLoaded = True Then Return True
-        ' The flag is set before the first await. A second call made while the request is
-        ' still running returns True at once, before the list has arrived.
-        LookupsLoaded = True
+        ' The flag is set only once the list has arrived. A second call made while the
+        ' request is still running makes its own request.
         With New DataProxy.RequestConnectionProxy(UseMaster)
             Dim srContext As ServerLKModelListReplyContext(Of LKRequestConnectionModel) =
                  Await .RequestConnectionLookupAsync("").ConfigureAwait(False)
             Dim newLKVMList As New List(Of LKRequestConnectionViewModel)
-            ' A failed request still leaves LookupsLoaded True and installs an empty list. No
-            ' retry happens on a later call.
+            ' A failed request installs an empty list and leaves LookupsLoaded unset, so a
+            ' later call retries.
             If srContext.Success = True Then
                 For Each ModelItem As LKRequestConnectionModel In srContext.ModelList
                     ' Each server model is wrapped in a new LKRequestConnectionViewModel,
@@ -4194,6 +4195,7 @@ Public Class ApplicationConsentViewModel
                 ' This writes the private field. When a parent collection exists, the getter
                 ' keeps reading the collection's list instead.
                 Me.RequestConnectionLK = newLKVMList
+                LookupsLoaded = True
             Else
                 Me.RequestConnectionLK = New List(Of LKRequestConnectionViewModel)
             End If
@@ -4202,8 +4204,8 @@ Public Class ApplicationConsentViewModel
             RaisePropertyChanged("AvailableRequestConnectionLK")
             RaisePropertyChanged("RequestConnectionID_DisplayName")
         End With
-        ' Returns True on every path, including a failed request, so the LookupsLoaded value
-        ' set by the caller is True either way.
-        Return True
+        ' Returns whether the list is loaded, so the LookupsLoaded value set by the caller
+        ' stays False after a failed request.
+        Return LookupsLoaded
     End Function
 End Class
