@@ -158,6 +158,11 @@ Public Class ApplicationConsentViewModelCollection
             ' gets the reply from the last step that ran.
             ServerReply = Await proxy.UpdateApplicationConsentListAsync(ItemList)
 
+            'Break on server error
+            If Not ServerReply.Success Then
+                Return ServerReply
+            End If
+
             'Execute After Update Code
             For Each ApplicationConsentViewModel In VmList.Where(Function(x) Not x.ItemModelBase Is Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted)
 
@@ -276,9 +281,9 @@ Public Class ApplicationConsentViewModelCollection
 
                 'Raise Property Change to Update User Interface
                 RaisePropertyChanged("AvailableRequestConnectionLK")
-                ' The property name is raised as written, so bindings on it are refreshed
+                ' The lookup list itself is raised too, so bindings on it are refreshed
                 ' along with the filtered list.
-                RaisePropertyChanged("RequestConnectionID_DisplayName")
+                RaisePropertyChanged("RequestConnectionLK")
 
             End If
 
