@@ -117,6 +117,7 @@ Public Class ApplicationEvidenceViewModelCollection
         tmpModelList = (From x In Me.VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)).Select(Function(ApplicationEvidenceViewModel) ApplicationEvidenceViewModel.ItemModel).ToList
         If tmpModelList.Count > 0 Then
             returnValue = Await proxy.UpdateApplicationEvidenceListAsync(tmpModelList)
+            If returnValue.Success = False Then Return returnValue
 
             ' The after-save step runs only for items that changed.
             For Each tmpItemViewModel In (From x In Me.VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted)
