@@ -97,6 +97,7 @@ Public Class ApplicationLineContactConsentViewModelCollection
         ' reply starts out as a new ServerReplyContext.
         If ModelList.Count > 0 Then
             ServerReplyContext = Await ServerProxy.UpdateApplicationLineContactConsentListAsync(ModelList)
+            If Not ServerReplyContext.Success Then Return ServerReplyContext
             ' Only items whose last save added, modified or deleted them get this step. The
             ' first failure returns at once, skipping the progress count and the accept step.
             For Each Model In VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted)
