@@ -449,7 +449,7 @@ Partial Public Class ApplicationLineViewModel
                 If ChangePropertyValue(ItemModel.MedicalInformationForm, value, "MedicalInformationForm") Then
                     RaisePropertyChanged("MedicalInformationForm")
                     RaisePropertyChanged("MedicalInformationForm_Visible")
-                    RaisePropertyChanged("MedicalInformationForm_MedicalInformationFormLK")
+                    RaisePropertyChanged("MedicalInformationForm_TortenixFormLK")
                 End If
 
                 'Mark the underlying data as modified so that the update functions will be called
