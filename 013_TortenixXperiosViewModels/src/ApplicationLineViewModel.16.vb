@@ -175,6 +175,7 @@ Partial Public Class ApplicationLineViewModel
             ' be Nothing here because of the earlier return.
             If m_ActivityRate_ActivityRateLK Is Nothing OrElse m_ActivityRate_ActivityRateLK.ID <> curValue Then
 
+                m_ActivityRate_ActivityRateLK = Nothing
                 'Get the right one for this parent
                 If Me.ParentCollection IsNot Nothing Then
                     ' The search is linear and stops at the first matching ID, so with duplicate
