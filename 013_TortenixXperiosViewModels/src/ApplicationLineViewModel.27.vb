@@ -221,6 +221,7 @@ Partial Public Class ApplicationLineViewModel
                 ' AdditionalInformationForm changes, the next read searches the list again.
                 If m_AdditionalInformationForm_TortenixFormLK Is Nothing OrElse m_AdditionalInformationForm_TortenixFormLK.ID <> AdditionalInformationForm Then
                     'Data member is not set, or not correct.
+                    m_AdditionalInformationForm_TortenixFormLK = Nothing
                     'Look for the object.
                     'if we do not have a parent collection, then we will need to look in the LK collection attached to this object.
                     If ParentCollection IsNot Nothing Then
@@ -587,6 +588,7 @@ Partial Public Class ApplicationLineViewModel
                 ' cache keyed by its own foreign key.
                 If m_HireInformationForm_TortenixFormLK Is Nothing OrElse m_HireInformationForm_TortenixFormLK.ID <> HireInformationForm Then
                     'Data member is not set, or not correct.
+                    m_HireInformationForm_TortenixFormLK = Nothing
                     'Look for the object.
                     'if we do not have a parent collection, then we will need to look in the LK collection attached to this object.
                     If ParentCollection IsNot Nothing Then
