@@ -86,7 +86,7 @@ Partial Public Class ApplicationLineViewModel
             If Bootstrapper.IsDesignMode Then Return False
             ' Read through the same null-conditional access as the text fields, so it depends on
             ' PupilID_PupilLK being set for a real value.
-            Return PupilID_PupilLK?.LookedAfterChild
+            Return If(PupilID_PupilLK?.LookedAfterChild, False)
         End Get
     End Property
 
@@ -126,7 +126,7 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property PupilID_Adult As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return PupilID_PupilLK?.Adult
+            Return If(PupilID_PupilLK?.Adult, False)
         End Get
     End Property
 
@@ -574,7 +574,7 @@ Partial Public Class ApplicationLineViewModel
             If Bootstrapper.IsDesignMode Then Return 1
             ' Read through the null-conditional access like the other fields. The visibility rule
             ' then reads the result as a plain Integer, with 0 meaning unset.
-            Return PupilID_PupilLK?.SchoolYearOffset
+            Return If(PupilID_PupilLK?.SchoolYearOffset, 0)
         End Get
     End Property
 
