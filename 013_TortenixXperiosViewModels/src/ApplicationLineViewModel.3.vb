@@ -278,6 +278,10 @@ Partial Public Class ApplicationLineViewModel
         Set(ByVal value As Boolean)
             Dim oldValue As Boolean = AskAuditionQuestions.HasValue
 
+            If value = False Then
+                AskAuditionQuestions = Nothing
+            End If
+
             RaisePropertyChanged("AskAuditionQuestions_IsChecked")
             RaisePropertyChanged("AskAuditionQuestions_Visible")
             PropertyModified("AskAuditionQuestions_IsChecked", oldValue, True)
