@@ -331,7 +331,7 @@ Partial Public Class ApplicationLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return PupilID_PupilLK?.ConsentGiven1
+                Return If(PupilID_PupilLK?.ConsentGiven1, False)
             End If
         End Get
     End Property
@@ -640,7 +640,7 @@ Partial Public Class ApplicationLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                Return ResourceGroup_ResourceGroupLK?.ResourceCategory
+                Return If(ResourceGroup_ResourceGroupLK?.ResourceCategory, Guid.Empty)
             End If
         End Get
     End Property
@@ -772,6 +772,7 @@ Partial Public Class ApplicationLineViewModel
                 ' a matching ID wins, so duplicate IDs resolve to the earliest one in list order.
                 If m_ResourceGroup_ResourceGroupLK Is Nothing OrElse m_ResourceGroup_ResourceGroupLK.ID <> ResourceGroup Then
                     'Not correct, go ahead and find it
+                    m_ResourceGroup_ResourceGroupLK = Nothing
                     If ParentCollection IsNot Nothing Then
                         For Each l_Item As LKResourceGroupViewModel In ParentCollection.ResourceGroupLK
                             If l_Item.ID = ResourceGroup Then
