@@ -266,6 +266,7 @@ Partial Public Class ApplicationLineViewModel
                 ' The cached item is reused only while its ID still equals ServiceType. Changing
                 ' ServiceType forces a fresh search on the next read.
                 If m_ServiceType_ServiceTypeLK Is Nothing OrElse m_ServiceType_ServiceTypeLK.ID <> ServiceType Then
+                    m_ServiceType_ServiceTypeLK = Nothing
                     If ParentCollection IsNot Nothing Then
                         ' The first item whose ID matches is taken and later duplicates are
                         ' ignored.
