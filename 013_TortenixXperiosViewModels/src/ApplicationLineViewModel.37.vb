@@ -280,6 +280,7 @@ Partial Public Class ApplicationLineViewModel
                     ' The cached item is reused while its ID still matches Subject. A changed
                     ' Subject forces a linear search of the lookup list.
                     If m_Subject_SubjectLK Is Nothing OrElse m_Subject_SubjectLK.ID <> Subject Then
+                        m_Subject_SubjectLK = Nothing
                         If ParentCollection IsNot Nothing Then
                             ' A line inside a collection searches the collection's list. A
                             ' line with no collection searches its own SubjectLK.
