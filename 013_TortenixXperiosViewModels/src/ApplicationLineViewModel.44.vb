@@ -279,6 +279,7 @@ Partial Public Class ApplicationLineViewModel
             If Not (Me.m_VATCode_VATCodeLK Is Nothing OrElse Me.m_VATCode_VATCodeLK.ID <> Me.VATCode) Then
                 Return Me.m_VATCode_VATCodeLK
             End If
+            Me.m_VATCode_VATCodeLK = Nothing
             If (Not Me.ParentCollection Is Nothing) Then
                 ' The first entry whose ID matches wins. Lines in a collection share the
                 ' collection's list, and a detached line uses its own VATCodeLK.
