@@ -109,8 +109,6 @@ Partial Public Class ApplicationLineViewModel
             Dim oldValue As Boolean = Disability8.HasValue
             If Not value Then
                 Disability8 = Nothing
-            Else
-                Disability8 = Nothing
             End If
             RaisePropertyChanged("Disability8_IsChecked")
             RaisePropertyChanged("Disability8_Visible")
@@ -568,8 +566,6 @@ Partial Public Class ApplicationLineViewModel
         Set(value As Boolean)
             Dim oldValue As Boolean = DiscountCodeID.HasValue
             If Not value Then
-                DiscountCodeID = Nothing
-            Else
                 DiscountCodeID = Nothing
             End If
             RaisePropertyChanged("DiscountCodeID_IsChecked")
