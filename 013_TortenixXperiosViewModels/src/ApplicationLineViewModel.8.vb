@@ -415,8 +415,6 @@ Partial Public Class ApplicationLineViewModel
             Dim currentValue As Boolean = EthnicGroup.HasValue
             If Not value Then
                 EthnicGroup = Nothing
-            Else
-                EthnicGroup = Nothing
             End If
             Me.RaisePropertyChanged("EthnicGroup_IsChecked")
             Me.RaisePropertyChanged("EthnicGroup_Visible")
