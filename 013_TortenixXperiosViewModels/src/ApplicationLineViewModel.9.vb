@@ -39,7 +39,7 @@ Partial Public Class ApplicationLineViewModel
             If ChangePropertyValue(ItemModel.ExamCentre, value) Then
                 RaisePropertyChanged("ExamCentre")
                 RaisePropertyChanged("ExamCentre_Visible")
-                RaisePropertyChanged("ExamCentre_ExamCentreLK")
+                RaisePropertyChanged("ExamCentre_ExamBoardCentreLK")
             End If
             ' These steps run even when the value did not change. Assigning the same value
             ' still marks the item, this line and its parent collection as modified.
@@ -181,8 +181,6 @@ Partial Public Class ApplicationLineViewModel
         Set(ByVal value As Boolean)
             Dim PreviousValue As Boolean = (ExamSessionGrade IsNot Nothing)
             If value = False Then
-                ExamSessionGrade = Nothing
-            Else
                 ExamSessionGrade = Nothing
             End If
             RaisePropertyChanged("ExamSessionGrade_IsChecked")
