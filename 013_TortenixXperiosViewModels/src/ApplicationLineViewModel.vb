@@ -831,7 +831,7 @@ Partial Public Class ApplicationLineViewModel
                     ' notified with the value.
                     RaisePropertyChanged("AdditionalInformationForm")
                     RaisePropertyChanged("AdditionalInformationForm_Visible")
-                    RaisePropertyChanged("AdditionalInformationForm_AdditionalInformationFormLK")
+                    RaisePropertyChanged("AdditionalInformationForm_TortenixFormLK")
                 End If
                 ItemModel.MarkAsModified()
                 If Attached Then
