@@ -81,7 +81,7 @@ Partial Public Class ApplicationLineViewModelCollection
             iReply = Await iProxy.UpdateApplicationLineModelListAsync(iList)
 
             For Each iItemVM In Me.VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso
-                                                              x.ItemModelBase.WasAddedOrModifiedOrDeleted())
+                                                              x.ItemModelBase.WasAddedOrModifiedOrDeleted() AndAlso iList.Contains(x.ItemModel))
                 'Update all lookups to point to correct records
                 iReply = Await iItemVM.AfterUpdateUserCodeAsync()
                 ' Returning here skips the wrap-up and accept steps, so no line has its
