@@ -219,8 +219,6 @@ Partial Public Class ApplicationLineViewModel
                Dim OldValue As Boolean = Me.Disability1.HasValue
                If Value = False Then
 				Me.Disability1 = Nothing
-			Else
-				Me.Disability1 = Nothing
 			End If
 			' Raised on every call, because the Disability1 setter raises only Disability1 and
 			' Disability1_Visible, not this property.
@@ -336,8 +334,6 @@ Partial Public Class ApplicationLineViewModel
                Dim OldValue As Boolean = Me.Disability2.HasValue
                If Value = False Then
 				Me.Disability2 = Nothing
-			Else
-				Me.Disability2 = Nothing
 			End If
 			' The Disability2 setter does not raise this property, so it is raised here.
 			RaisePropertyChanged("Disability2_IsChecked")
@@ -447,8 +443,6 @@ Partial Public Class ApplicationLineViewModel
                ' Prior checked state, read before Disability3 is assigned.
                Dim OldValue As Boolean = Me.Disability3.HasValue
                If Value = False Then
-				Me.Disability3 = Nothing
-			Else
 				Me.Disability3 = Nothing
 			End If
 			' The Disability3 setter does not raise this property, so it is raised here.
@@ -560,8 +554,6 @@ Partial Public Class ApplicationLineViewModel
                Dim OldValue As Boolean = Me.Disability4.HasValue
                If Value = False Then
 				Me.Disability4 = Nothing
-			Else
-				Me.Disability4 = Nothing
 			End If
 			' The Disability4 setter does not raise this property, so it is raised here.
 			RaisePropertyChanged("Disability4_IsChecked")
@@ -671,8 +663,6 @@ Partial Public Class ApplicationLineViewModel
                ' Prior checked state, read before Disability5 is assigned.
                Dim OldValue As Boolean = Me.Disability5.HasValue
                If Value = False Then
-				Me.Disability5 = Nothing
-			Else
 				Me.Disability5 = Nothing
 			End If
 			' The Disability5 setter does not raise this property, so it is raised here.
@@ -784,8 +774,6 @@ Partial Public Class ApplicationLineViewModel
                Dim OldValue As Boolean = Me.Disability6.HasValue
                If Value = False Then
 				Me.Disability6 = Nothing
-			Else
-				Me.Disability6 = Nothing
 			End If
 			' The Disability6 setter does not raise this property, so it is raised here.
 			RaisePropertyChanged("Disability6_IsChecked")
@@ -895,8 +883,6 @@ Partial Public Class ApplicationLineViewModel
                ' Prior checked state, read before Disability7 is assigned.
                Dim OldValue As Boolean = Me.Disability7.HasValue
                If Value = False Then
-				Me.Disability7 = Nothing
-			Else
 				Me.Disability7 = Nothing
 			End If
 			' The Disability7 setter does not raise this property, so it is raised here.
