@@ -579,8 +579,6 @@ Partial Public Class ApplicationViewModel
                 ' parent as modified and logs a Booker change in addition to the
                 ' Booker_IsChecked entry below.
                 Booker = Nothing
-            Else
-                Booker = Nothing
             End If
             Me.RaisePropertyChanged("Booker_IsChecked")
             Me.RaisePropertyChanged("Booker_Visible")
