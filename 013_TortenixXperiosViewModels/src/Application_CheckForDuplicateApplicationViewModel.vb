@@ -116,11 +116,10 @@ Public Class Application_CheckForDuplicateApplicationViewModel
             If ItemModel IsNot Nothing Then
                 ' Captured before the change so PropertyModified receives the previous value.
                 Dim OldValue As Integer = ItemModel.Result
-                If ChangePropertyValue(ItemModel.Result, Value, "Result") Then
-                    RaisePropertyChanged("Result")
-                End If
-                ' This runs whether or not ChangePropertyValue reported a change, so assigning the
-                ' same value still marks the item as modified.
+                If Not ChangePropertyValue(ItemModel.Result, Value, "Result") Then Return
+                RaisePropertyChanged("Result")
+                ' This runs only when ChangePropertyValue reported a change, so assigning the
+                ' same value leaves the item unmodified.
                 ItemModel.MarkAsModified()
                 ' Only attached items mark their parent collection as modified.
                 If Attached Then
