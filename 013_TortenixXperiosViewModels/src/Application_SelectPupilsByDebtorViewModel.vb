@@ -385,8 +385,6 @@ Public Class Application_SelectPupilsByDebtorViewModel
             OldValue = CurrentValue.HasValue
             If Not value Then
                 PupilID = Nothing
-            Else
-                PupilID = Nothing
             End If
             RaisePropertyChanged("PupilID_IsChecked")
             RaisePropertyChanged("PupilID_Visible")
