@@ -567,7 +567,7 @@ Partial Public Class AuditionApplicantItemViewModel
                     RaisePropertyChanged("ExamBoardGradeCurrentEstimate")
                     RaisePropertyChanged("ExamBoardGradeCurrentEstimate_Visible")
 
-                    RaisePropertyChanged("ExamBoardGradeCurrentEstimate_ExamBoardGradeCurrentEstimateLK")
+                    RaisePropertyChanged("ExamBoardGradeCurrentEstimate_ExamBoardGradeLK")
                 End If
                 ItemModel.MarkAsModified()
                 If Me.Attached Then Me.ParentCollection.Modified = True
