@@ -42,10 +42,11 @@ Partial Public Class AuditionApplicantItemViewModelCollection
             If cwl.Success = False Then Return cwl
         Next
 
-        ' Only added and modified items go into this batch, even when the Deleted flag is set,
+        ' Added, modified and deleted items selected by the action mask go into this batch,
         ' so the whole server block below runs only if at least one such item exists.
         Dim msg = Me.VmList.Where(Function(x) (CBool((CInt(ObjectStateAction) And CInt(ObjectStateActionEnum.Added)) <> 0) AndAlso x.ItemModelBase.ObjectState = ObjectStateEnum.Added) OrElse
-                                                (CBool((CInt(ObjectStateAction) And CInt(ObjectStateActionEnum.Modified)) <> 0 AndAlso x.ItemModelBase.ObjectState = ObjectStateEnum.Modified))
+                                                (CBool((CInt(ObjectStateAction) And CInt(ObjectStateActionEnum.Modified)) <> 0 AndAlso x.ItemModelBase.ObjectState = ObjectStateEnum.Modified)) OrElse
+                                                (CBool((CInt(ObjectStateAction) And CInt(ObjectStateActionEnum.Deleted)) <> 0) AndAlso x.ItemModelBase.ObjectState = ObjectStateEnum.Deleted)
         ).Select(Function(AuditionApplicantItemViewModel) AuditionApplicantItemViewModel.ItemModel).ToList
 
         If msg.Count > 0 Then
