@@ -217,6 +217,7 @@ Partial Public Class AuditionApplicantTimeSlotViewModel
             If ItemModel IsNot Nothing Then
                 Dim oldValue = ItemModel.AuditionTimeSlot
                 If Me.ChangePropertyValue(ItemModel.AuditionTimeSlot, value, "AuditionTimeSlot") Then
+                    If m_AuditionTimeSlot_AuditionTimeSlotLK IsNot Nothing AndAlso m_AuditionTimeSlot_AuditionTimeSlotLK.ID <> value Then m_AuditionTimeSlot_AuditionTimeSlotLK = Nothing
                     Me.RaisePropertyChanged("AuditionTimeSlot")
                     ' The linked lookup name is raised too, so bindings on the slot display
                     ' refresh when the key changes.
@@ -374,7 +375,7 @@ Partial Public Class AuditionApplicantTimeSlotViewModel
             If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
             ' Without a loaded slot lookup this returns Date.MinValue. The list-mode visibility
             ' check relies on that value.
-            Return AuditionTimeSlot_AuditionTimeSlotLK?.SlotTime
+            Return If(AuditionTimeSlot_AuditionTimeSlotLK?.SlotTime, Date.MinValue)
         End Get
 
     End Property
@@ -515,7 +516,7 @@ Partial Public Class AuditionApplicantTimeSlotViewModel
     Public ReadOnly Property AuditionTimeSlot_Duration() As Integer
         Get
             If Bootstrapper.IsDesignMode Then Return CInt(1)
-            Return AuditionTimeSlot_AuditionTimeSlotLK?.Duration
+            Return If(AuditionTimeSlot_AuditionTimeSlotLK?.Duration, 0)
         End Get
 
     End Property
@@ -692,8 +693,8 @@ Partial Public Class AuditionApplicantTimeSlotViewModel
 
     End Function
     Public Async Function EnsureAuditionTimeSlot_AuditionTimeSlotLKLoadedAsync() As Task
-        ' The slot lookup is fetched only when none is held. Once set, it is not fetched again,
-        ' even when AuditionTimeSlot is later changed.
+        ' The slot lookup is fetched only when none is held. Changing AuditionTimeSlot clears it,
+        ' so the next call fetches the new slot.
         If AuditionTimeSlot_AuditionTimeSlotLK Is Nothing Then
             Dim AuditionTimeSlot_AuditionTimeSlotLKReply As ServerLKModelReplyContext(Of Models.LKAuditionTimeSlotModel) = Await New Tortenix.Xperios.DataProxy.AuditionTimeSlotProxy(Me.UseMaster, False).AuditionTimeSlotLookupItemAsync(CType(AuditionTimeSlot, Guid))
             AuditionTimeSlot_AuditionTimeSlotLK = New LKAuditionTimeSlotViewModel With {
