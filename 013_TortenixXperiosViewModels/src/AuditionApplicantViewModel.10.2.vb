@@ -652,7 +652,7 @@ Partial Public Class AuditionApplicantViewModel
 			' The design-mode placeholder is a date other than MinValue. It therefore passes
 			' the VisibleIfData check and also formats to a readable value.
 			If Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
-			Return Booker_ContactLK?.CreatedDate
+			Return If(Booker_ContactLK?.CreatedDate, Date.MinValue)
 		End Get
 	End Property
 
@@ -792,7 +792,7 @@ Partial Public Class AuditionApplicantViewModel
 			' The design-mode placeholder is non-zero, so the category stays visible under
 			' VisibleIfData in the designer.
 			If Bootstrapper.IsDesignMode = True Then Return 1
-			Return Booker_ContactLK?.ContactCategory
+			Return If(Booker_ContactLK?.ContactCategory, 0)
 		End Get
 	End Property
 
