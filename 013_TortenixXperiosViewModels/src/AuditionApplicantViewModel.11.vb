@@ -233,7 +233,7 @@ Partial Public Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return LeaveReason_LeaveReasonLK?.ApplyToTuition
+                Return If(LeaveReason_LeaveReasonLK?.ApplyToTuition, False)
             End If
         End Get
     End Property
@@ -587,7 +587,7 @@ Partial Public Class AuditionApplicantViewModel
                 ' Application".
                 Return 1
             Else
-                Return AdditionalInformationForm_TortenixFormLK?.TortenixFormType
+                Return If(AdditionalInformationForm_TortenixFormLK?.TortenixFormType, 0)
             End If
         End Get
     End Property
