@@ -107,7 +107,7 @@ Partial Public Class AuditionApplicantViewModel
                 Return False
             End If
 
-            Return PupilID_PupilLK?.YoungCarer
+            Return If(PupilID_PupilLK?.YoungCarer, False)
         End Get
 
     End Property
@@ -524,7 +524,7 @@ Partial Public Class AuditionApplicantViewModel
                 Return False
             End If
 
-            Return PupilID_PupilLK?.Contact1ShareInfoAllowed
+            Return If(PupilID_PupilLK?.Contact1ShareInfoAllowed, False)
         End Get
 
     End Property
@@ -574,7 +574,7 @@ Partial Public Class AuditionApplicantViewModel
                 Return False
             End If
 
-            Return PupilID_PupilLK?.Contact2ShareInfoAllowed
+            Return If(PupilID_PupilLK?.Contact2ShareInfoAllowed, False)
         End Get
 
     End Property
