@@ -47,6 +47,7 @@ Partial Public Class AuditionApplicantViewModel
                     End If
                 End If
                 '...else we need to reload the lookup
+                m_InvoiceTransID_DLInvoiceLK = Nothing
                 Task.Run(Async Function()
                              Await EnsureInvoiceTransID_DLInvoiceLKLoadedAsync()
                          End Function)
