@@ -70,8 +70,9 @@ Partial Public Class AuditionApplicantViewModel
                     If Me.ParentCollection Is Nothing AndAlso Me.TortenixFormLK Is Nothing = True Then Return Nothing
 
                     ' A cached item whose ID already equals AdditionalInformationForm skips
-                    ' the search. The cache is only replaced when a match is found.
+                    ' the search. Otherwise the cache is cleared and set only when a match is found.
                     If m_AdditionalInformationForm_TortenixFormLK Is Nothing = False AndAlso m_AdditionalInformationForm_TortenixFormLK.ID = Me.AdditionalInformationForm Then GoTo ReadData
+                    m_AdditionalInformationForm_TortenixFormLK = Nothing
 
                     If Me.ParentCollection IsNot Nothing Then
                         ' The first item with a matching ID wins.
