@@ -166,7 +166,7 @@ Partial Public Class AuditionApplicantViewModel
 				If ChangePropertyValue(Me.ItemModel.Bursary1, value, "Bursary1") Then
 					Me.RaisePropertyChanged("Bursary1")
 					Me.RaisePropertyChanged("Bursary1_Visible")
-					Me.RaisePropertyChanged("Bursary1_Bursary1LK")
+					Me.RaisePropertyChanged("Bursary1_BursaryLK")
 				End If
 				Me.ItemModel.MarkAsModified()
 				If Me.Attached Then
@@ -375,7 +375,7 @@ Partial Public Class AuditionApplicantViewModel
 				If ChangePropertyValue(Me.ItemModel.Bursary2, value, "Bursary2") Then
 					Me.RaisePropertyChanged("Bursary2")
 					Me.RaisePropertyChanged("Bursary2_Visible")
-					Me.RaisePropertyChanged("Bursary2_Bursary2LK")
+					Me.RaisePropertyChanged("Bursary2_BursaryLK")
 				End If
 				Me.ItemModel.MarkAsModified()
 				If Me.Attached Then
