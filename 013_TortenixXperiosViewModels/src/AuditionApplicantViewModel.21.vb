@@ -327,8 +327,9 @@ Partial Public Class AuditionApplicantViewModel
                     End If
                 Next
             End If
-' Every successful path jumps here. If the scan finds no match, the field keeps whatever it held
-' before and that value is returned.
+            m_Remission_RemissionLK = Nothing
+' Every successful path jumps here. If the scan finds no match, the field is cleared and Nothing
+' is returned.
 BreakL:
 
             Return m_Remission_RemissionLK
