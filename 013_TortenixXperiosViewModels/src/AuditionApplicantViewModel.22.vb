@@ -926,6 +926,8 @@ Partial Public Class AuditionApplicantViewModel
             If CurrentID = Subsidy Then GoTo CacheIsValid
           End If
 
+          m_Subsidy_SubsidyLK = Nothing
+
           'Lookup the appropriate VM in the Parent List
           If ParentCollection IsNot Nothing Then
             ' Whenever a parent collection exists, its list is searched instead of the view
