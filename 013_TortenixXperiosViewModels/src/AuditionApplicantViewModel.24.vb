@@ -191,6 +191,7 @@ Partial Public Class AuditionApplicantViewModel
             ' The cached row is reused until it is empty or its ID no longer equals ServiceType;
             ' only then is the list scanned.
             If m_ServiceType_ServiceTypeLK Is Nothing OrElse m_ServiceType_ServiceTypeLK.ID <> ServiceType Then
+                m_ServiceType_ServiceTypeLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each LKFld As LKServiceTypeViewModel In ParentCollection.ServiceTypeLK
                         If LKFld.ID = ServiceType Then
