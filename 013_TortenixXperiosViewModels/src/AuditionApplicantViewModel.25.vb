@@ -86,7 +86,7 @@ Partial Public Class AuditionApplicantViewModel
       ' retries the load.
       Me.AuditionItemsLoaded = True
       ' Selects the first record after the list is filled.
-      Me.AuditionApplicantItemViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.First)
+      Me.AuditionApplicantItemViewModelCollection?.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.First)
     End If
 
     Return New ServerReplyContext
