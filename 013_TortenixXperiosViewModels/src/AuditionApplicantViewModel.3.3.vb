@@ -242,7 +242,7 @@ Partial Public Class AuditionApplicantViewModel
 					' Visibility in View mode depends on whether a code is set, so it is
 					' re-evaluated on each change.
 					RaisePropertyChanged("DiscountCodeID_Visible")
-					RaisePropertyChanged("DiscountCodeID_DiscountCodeIDLK")
+					RaisePropertyChanged("DiscountCodeID_DiscountCodeLK")
 				End If
 				ItemModel.MarkAsModified()										'Mark the Model as Modified
 				If Me.Attached = True Then ParentCollection.Modified = True		'Mark the Parent Model as Modified
