@@ -395,7 +395,7 @@ Partial Public Class AuditionApplicantViewModel
                 Return False
             End If
 
-            Return Debtor_DebtorLK?.Individual
+            Return If(Debtor_DebtorLK?.Individual, False)
         End Get
     End Property
 
@@ -442,7 +442,7 @@ Partial Public Class AuditionApplicantViewModel
             End If
 
             ' Returned as an Integer, so callers always see a number, never Nothing.
-            Return Debtor_DebtorLK?.ContactCategory
+            Return If(Debtor_DebtorLK?.ContactCategory, 0)
         End Get
     End Property
 
