@@ -46,6 +46,7 @@ Partial Public Class AuditionApplicantViewModel
                     ' cached entry's ID differs from the current Bursary1. A matching cache is
                     ' returned without touching the list.
                     If m_Bursary1_BursaryLK.ID = Bursary1 = False Then
+                        m_Bursary1_BursaryLK = Nothing
                         'we have to load it from the LK view model list
                         If ParentCollection IsNot Nothing Then
                             ' Linear search where the first entry with a matching ID wins.
@@ -200,6 +201,7 @@ Partial Public Class AuditionApplicantViewModel
                     ' This reads as (ID = Bursary2) = False. The list is searched only when the
                     ' cached entry belongs to another ID.
                     If m_Bursary2_BursaryLK.ID = Bursary2 = False Then
+                        m_Bursary2_BursaryLK = Nothing
                         'we have to load it from the LK view model list
                         If ParentCollection IsNot Nothing Then
                             For Each e As LKBursaryViewModel In ParentCollection.BursaryLK
