@@ -160,9 +160,9 @@ Public ReadOnly Property Debtor_BlockAllCommunication() As Boolean
                 Return Nothing
             Else
                 ' The lookup is reached with ?., so when Debtor_DebtorLK is Nothing the
-                ' Boolean? result is Nothing, which converts to False on return. A missing
+                ' Boolean? result is Nothing, which is replaced by False on return. A missing
                 ' debtor therefore reads the same as one whose communication is not blocked.
-                Return Me.Debtor_DebtorLK?.BlockAllCommunication
+                Return If(Me.Debtor_DebtorLK?.BlockAllCommunication, False)
             End If
         End Get
     End Property
@@ -448,9 +448,9 @@ Public ReadOnly Property DiscountCodeID_DiscountCodeValue() As Single
                 ' since 0 would hide it.
                 Return 1
             Else
-                ' With no discount code loaded, ?. yields Nothing, which becomes 0 as a
+                ' With no discount code loaded, ?. yields Nothing, which is replaced by 0 as a
                 ' Single. Callers cannot tell "no code" from a code whose value is zero.
-                Return Me.DiscountCodeID_DiscountCodeLK?.DiscountCodeValue
+                Return If(Me.DiscountCodeID_DiscountCodeLK?.DiscountCodeValue, 0F)
             End If
         End Get
     End Property
@@ -509,7 +509,7 @@ Public ReadOnly Property DiscountCodeID_NoOfUses() As Integer
                 ' A nonzero design value keeps the count visible in View mode in the designer.
                 Return 1
             Else
-                Return Me.DiscountCodeID_DiscountCodeLK?.NoOfUses
+                Return If(Me.DiscountCodeID_DiscountCodeLK?.NoOfUses, 0)
             End If
         End Get
     End Property
@@ -555,7 +555,7 @@ Public ReadOnly Property DiscountCodeID_NoUsed() As Integer
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.DiscountCodeID_DiscountCodeLK?.NoUsed
+                Return If(Me.DiscountCodeID_DiscountCodeLK?.NoUsed, 0)
             End If
         End Get
     End Property
