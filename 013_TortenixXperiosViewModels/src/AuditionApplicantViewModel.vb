@@ -253,10 +253,9 @@ Partial Public Class AuditionApplicantViewModel
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ElseIf ItemModel IsNot Nothing Then
                 ' The model holds Audition as a nullable Guid, since the setter passes it to
-                ' ChangePropertyValue(Of Guid?). This getter returns a plain Guid through .Value,
-                ' so it requires Audition to be set on the model. Reading it while the model's
-                ' Audition is empty throws InvalidOperationException.
-                Return ItemModel.Audition.Value
+                ' ChangePropertyValue(Of Guid?). This getter returns a plain Guid, so an empty
+                ' Audition on the model reads as Guid.Empty.
+                Return ItemModel.Audition.GetValueOrDefault()
             ElseIf LKAuditionApplicantViewModel IsNot Nothing Then
                 Return LKAuditionApplicantViewModel.GetValue(Of Guid)("Audition")
             Else
@@ -265,9 +264,9 @@ Partial Public Class AuditionApplicantViewModel
         End Get
         Set(value As Guid)
             If ItemModel IsNot Nothing Then
-                ' Same precondition as the getter: the old value is read through .Value before the
-                ' new one is written, so the model must already hold an Audition.
-                Dim oldValue As Guid = ItemModel.Audition.Value
+                ' As in the getter, the old value is read before the new one is written, and an
+                ' empty Audition on the model reads as Guid.Empty.
+                Dim oldValue As Guid = ItemModel.Audition.GetValueOrDefault()
                 ' The incoming value is a non-nullable Guid, so this setter can change the model's
                 ' Audition but can never clear it back to empty.
                 If ChangePropertyValue(Of Guid?)(ItemModel.Audition, value, NameOf(Audition)) Then
