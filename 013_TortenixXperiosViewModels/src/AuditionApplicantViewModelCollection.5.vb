@@ -124,6 +124,12 @@ Partial Public Class AuditionApplicantViewModelCollection
             Dim rpl = Await dbAuditionApplicant.AuditionApplicantLookupByInvoiceTransIDAuditionAsync(InvoiceTransID, Audition)
             If Not rpl.Success Then Return rpl.ToServerReplyContext
             For Each lk In rpl.ModelList
+                If Not ClearList Then
+                    ' Every item must be an AuditionApplicantViewModel, or this cast throws.
+                    If VmList.Any(Function(a) DirectCast(a, AuditionApplicantViewModel).AuditionApplicant = lk.AuditionApplicant) Then
+                        Continue For
+                    End If
+                End If
                 Await (New AuditionApplicantViewModel(Me, True, Nothing, New LKAuditionApplicantViewModel With {.LKAuditionApplicantModel = lk}, False)).InitialiseDataloadAsync
             Next
         End Using
