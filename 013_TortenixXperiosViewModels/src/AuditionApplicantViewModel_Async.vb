@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.Models
 
 Partial Public Class AuditionApplicantViewModel
     Protected Overrides Async Function GetItemAsyncHelper(auditionApplicantID As Integer, auditionEvidenceID As Integer, dependantsMask As IncludeDependantsMaskEnum) As Task(Of Core.ServerReplyContext)
-        Return Await GetItemAsync(AuditionApplicant, dependantsMask)
+        Return Await GetItemAsync(auditionApplicantID, dependantsMask)
     End Function
 
     Public Overloads Async Function GetItemAsync(auditionApplicantID As Integer,
