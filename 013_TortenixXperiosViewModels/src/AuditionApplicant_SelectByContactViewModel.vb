@@ -633,8 +633,6 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Dim oldValue As Boolean = Not Booker Is Nothing
 		If Value = False Then
 			Booker = Nothing
-		Else
-			Booker = Nothing
 		End If
 			' These notifications and the change record are sent on every set, even when Booker
 			' was already Nothing.
@@ -971,8 +969,6 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		' the earlier state.
 		Dim oldValue As Boolean = Not Debtor Is Nothing
 		If Value = False Then
-			Debtor = Nothing
-		Else
 			Debtor = Nothing
 		End If
 			RaisePropertyChanged(NameOf(Debtor_IsChecked))
@@ -1631,8 +1627,6 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		' the earlier state.
 		Dim oldValue As Boolean = Not PupilID Is Nothing
 		If Value = False Then
-			PupilID = Nothing
-		Else
 			PupilID = Nothing
 		End If
 			RaisePropertyChanged(NameOf(PupilID_IsChecked))
