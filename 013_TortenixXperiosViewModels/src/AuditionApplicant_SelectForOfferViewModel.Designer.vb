@@ -1022,6 +1022,9 @@ Public Class AuditionApplicant_SelectForOfferViewModel
         End Get
         Set(ByVal value As Boolean)
             Dim PreviousValue As Boolean = Me.DiscountCodeValue.HasValue
+            If value = False Then
+                Me.DiscountCodeValue = Nothing
+            End If
             Me.RaisePropertyChanged("DiscountCodeValue_IsChecked")
             Me.RaisePropertyChanged("DiscountCodeValue_Visible")
             Me.PropertyModified("DiscountCodeValue_IsChecked", PreviousValue, True)
