@@ -369,8 +369,8 @@ Partial Public Class AuditionGenreViewModel
     Public ReadOnly Property Genre_Position As Integer
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            ' With no lookup entry, the null-propagated Nothing converts to 0 for an Integer.
-            Return Me.Genre_GenreLK?.Position
+            ' With no lookup entry, 0 is returned.
+            Return If(Me.Genre_GenreLK?.Position, 0)
         End Get
     End Property
 
