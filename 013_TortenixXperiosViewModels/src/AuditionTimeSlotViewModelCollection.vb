@@ -135,7 +135,7 @@ Public Class AuditionTimeSlotViewModelCollection
 
     Public ReadOnly Property SlotTimeFormatted_Label As String
         Get
-            Return XperiosLanguage.GetLanguageString("SlotTime" & vbCrLf, "Slot Time")
+            Return XperiosLanguage.GetLanguageString("SlotTime", "Slot Time")
         End Get
     End Property
 
