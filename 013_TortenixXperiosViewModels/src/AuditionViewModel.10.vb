@@ -606,7 +606,7 @@ Partial Public Class AuditionViewModel
     ''' </summary>
     Public Overrides Sub AfterViewModeChanged()
         'Handle description same as name
-        If ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode AndAlso AuditionDsc <> "" Then SetImageDescription(AuditionDsc & " " & FullDsc)
+        If ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode AndAlso AuditionDsc <> "" Then SetImageDescription(AuditionDsc & ". " & FullDsc)
     End Sub
     ''' <summary>
     ''' Only these two keys are translated here. For any other name the method returns False and
@@ -676,8 +676,10 @@ Partial Public Class AuditionViewModel
             ' A change of academic year overwrites StartDate and EndDate with that year's bounds,
             ' replacing any dates entered by hand.
             Case "AcademicYear" 'Get the year start and end from the relevant year. These will be bypassed
-                StartDate = AcademicYear_AcademicYearLK.YearStart
-                EndDate = AcademicYear_AcademicYearLK.YearEnd
+                If AcademicYear_AcademicYearLK IsNot Nothing Then
+                    StartDate = AcademicYear_AcademicYearLK.YearStart
+                    EndDate = AcademicYear_AcademicYearLK.YearEnd
+                End If
             Case "StartDate", "EndDate"
                 RaisePropertyChanged("StartMinDate")
                 RaisePropertyChanged("StartMaxDate")
