@@ -39,6 +39,9 @@ Partial Public Class AuditionViewModel
 			' Takes the item just after the current one in list order and swaps the two positions;
 			' the refresh then re-sorts the list.
 			Dim SelectedVM = AuditionItemViewModelCollection.VmFilteredList.SkipWhile(Function(i) i IsNot AuditionItemViewModelCollection.CurrentListViewModel).Skip(1).FirstOrDefault
+			If SelectedVM Is Nothing Then
+				Return New CommandReplyContext(True)
+			End If
 			Dim p1 = AuditionItemViewModelCollection.CurrentListViewModel.Position
 			AuditionItemViewModelCollection.CurrentListViewModel.Position = SelectedVM.Position
 			SelectedVM.Position = p1
@@ -47,6 +50,9 @@ Partial Public Class AuditionViewModel
 		Case "MoveUp"
 			' Reversing the list makes the same search find the item just before the current one.
 			Dim SelectedVM = AuditionItemViewModelCollection.VmFilteredList.Reverse.SkipWhile(Function(i) i IsNot AuditionItemViewModelCollection.CurrentListViewModel).Skip(1).FirstOrDefault
+			If SelectedVM Is Nothing Then
+				Return New CommandReplyContext(True)
+			End If
 			Dim p1 = AuditionItemViewModelCollection.CurrentListViewModel.Position
 			AuditionItemViewModelCollection.CurrentListViewModel.Position = SelectedVM.Position
 			SelectedVM.Position = p1
@@ -70,7 +76,7 @@ Partial Public Class AuditionViewModel
 					' Minutes 58 and 59 would round up to 60, which Date does not accept, so they
 					' move to the next hour at :00.
 					If AdjustedTime.Minute > 57 Then
-						AdjustedTime = New Date(AdjustedTime.Year, .SlotTime.Month, AdjustedTime.Day, AdjustedTime.Hour + 1, 0, 0)
+						AdjustedTime = New Date(AdjustedTime.Year, .SlotTime.Month, AdjustedTime.Day, AdjustedTime.Hour, 0, 0).AddHours(1)
 					Else
 						If (AdjustedTime.Minute Mod 5) > 2 Then
 							AdjustedTime = New Date(AdjustedTime.Year, .SlotTime.Month, AdjustedTime.Day, AdjustedTime.Hour, AdjustedTime.Minute + (5 - (AdjustedTime.Minute Mod 5)), 0)
