@@ -29,13 +29,15 @@ Partial Public Class AuditionViewModel
                 Dim rcB As ServerReplyContext = Await BeforeUpdateUserCodeAsync()
                 rContext = rcB
 
-                ' Stage and progress counters are raised around the server call only, and only
-                ' for changed records.
-                UpdateStages = UpdateStages + 1
+                If rContext.Success = True Then
+                    ' Stage and progress counters are raised around the server call only, and only
+                    ' for changed records.
+                    UpdateStages = UpdateStages + 1
 
-                'Do the Update
-                rContext = Await dlgate.UpdateAuditionModelAsync(ItemModel)
-                UpdateProgress = UpdateProgress + 1
+                    'Do the Update
+                    rContext = Await dlgate.UpdateAuditionModelAsync(ItemModel)
+                    UpdateProgress = UpdateProgress + 1
+                End If
                 If rContext.Success = True Then
                     Dim rcA As ServerReplyContext = Await AfterUpdateUserCodeAsync()
                     rContext = rcA
