@@ -359,7 +359,7 @@ Partial Public Class AuditionViewModel
                     ' AdditionalInformationForm_Visible depends on whether a value is present in
                     ' View mode, so it is raised with the value.
                     RaisePropertyChanged("AdditionalInformationForm_Visible")
-                    RaisePropertyChanged("AdditionalInformationForm_AdditionalInformationFormLK")
+                    RaisePropertyChanged("AdditionalInformationForm_TortenixFormLK")
                 End If
                 Me.PropertyModified(Of Guid?)("AdditionalInformationForm", oldValue, True)
             End If
