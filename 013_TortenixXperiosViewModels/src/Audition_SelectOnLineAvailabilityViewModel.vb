@@ -108,8 +108,6 @@ Public Class Audition_SelectOnLineAvailabilityViewModel
             Dim oldValue As Boolean = ActivityLevel.HasValue
             If value = False Then
                 ActivityLevel = New Guid?
-            Else
-                ActivityLevel = New Guid?
             End If
             ' The setter announces its own name and the visibility itself, on top of whatever the
             ' ActivityLevel setter raised.
@@ -228,8 +226,6 @@ Public Class Audition_SelectOnLineAvailabilityViewModel
         Set(value As Boolean)
             Dim oldValue As Boolean = ActivitySection.HasValue
             If value = False Then
-                ActivitySection = New Guid?
-            Else
                 ActivitySection = New Guid?
             End If
             RaisePropertyChanged("ActivitySection_IsChecked")
