@@ -37,11 +37,11 @@ Public Class BaseFormula
     Set(value As FormulaValueTypeEnum)
       If ChangePropertyValue(m_FormulaValueType, value) Then
         RaisePropertyChanged("FormulaValueType")
-        ' Choosing True or False also sets DefaultValue to match. Choosing Formula leaves
+        ' For a Boolean default, choosing True or False also sets DefaultValue to match. Choosing Formula leaves
         ' DefaultValue as the fallback result.
-        If value = FormulaValueTypeEnum.False Then
+        If TypeOf m_DefaultValue Is Boolean AndAlso value = FormulaValueTypeEnum.False Then
           DefaultValue = False
-        ElseIf value = FormulaValueTypeEnum.True Then
+        ElseIf TypeOf m_DefaultValue Is Boolean AndAlso value = FormulaValueTypeEnum.True Then
           DefaultValue = True
         End If
         Me.ReportElement.RaisePropertyChanged(Me.PropertyName)
