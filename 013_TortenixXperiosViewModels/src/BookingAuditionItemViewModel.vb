@@ -1508,7 +1508,7 @@ Partial Public Class BookingAuditionItemViewModel
             If ChangeModified Then
                 RaisePropertyChanged("ExamBoardGradeCurrentEstimate")
                 RaisePropertyChanged("ExamBoardGradeCurrentEstimate_Visible")
-                RaisePropertyChanged("ExamBoardGradeCurrentEstimate_ExamBoardGradeCurrentEstimateLK")
+                RaisePropertyChanged("ExamBoardGradeCurrentEstimate_ExamBoardGradeLK")
             End If
             ItemModel.MarkAsModified()
             If Attached Then
@@ -1635,6 +1635,10 @@ Partial Public Class BookingAuditionItemViewModel
         Set(value As Boolean)
             Dim oldValue = ExamYear.HasValue
 
+            If value = False Then
+                'Setting value to false resets ExamYear to its default value
+                ExamYear = Nothing
+            End If
 
             RaisePropertyChanged("ExamYear_IsChecked")
             ' raise visible
