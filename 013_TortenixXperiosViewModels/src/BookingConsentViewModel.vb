@@ -1572,7 +1572,7 @@ Set(value As Boolean)
         ' With no connection to choose from, only a message is shown and RequestConnectionID
         ' keeps its current value. If the value was unset, IsChecked still reads False
         ' afterwards.
-        If AvailableRequestConnectionLK.Count = 0 Then
+        If AvailableRequestConnectionLK Is Nothing OrElse AvailableRequestConnectionLK.Count = 0 Then
             DisplayMessage("Select " & RequestConnectionID_Label, "No 'Request Connections' found. Please close this form and define at least one 'Request Connection' in order to select this option")
         Else
             ' Checking always selects the first available connection, replacing any connection
