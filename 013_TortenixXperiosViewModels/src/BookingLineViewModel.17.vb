@@ -612,7 +612,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 0
             End If
-            Return ServiceType_ServiceTypeLK?.BookingType
+            Return If(ServiceType_ServiceTypeLK?.BookingType, 0)
         End Get
     End Property
     ''' <summary>
