@@ -836,8 +836,6 @@ Partial Public Class BookingLineViewModel
             old = BookingPupil IsNot Nothing
             If value = False Then
                 BookingPupil = Nothing
-            Else
-                BookingPupil = Nothing
             End If
             RaisePropertyChanged("BookingPupil_IsChecked")
             RaisePropertyChanged("BookingPupil_Visible")
