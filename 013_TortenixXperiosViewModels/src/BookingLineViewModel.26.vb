@@ -164,7 +164,7 @@ Partial Public Class BookingLineViewModel
     Public ReadOnly Property VATCode_VATRate As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Me.VATCode_VATCodeLK?.VATRate
+            Return If(Me.VATCode_VATCodeLK?.VATRate, 0D)
         End Get
     End Property
     Public ReadOnly Property VATCode_VATRate_Formatted As String
