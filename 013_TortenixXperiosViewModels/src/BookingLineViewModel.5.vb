@@ -39,7 +39,7 @@ Partial Public Class BookingLineViewModel
                 ' In Edit mode ExamCentre_Visible depends on whether ExamCentre has a value,
                 ' so it is re-raised whenever ExamCentre changes.
                 Me.RaisePropertyChanged("ExamCentre_Visible")
-                Me.RaisePropertyChanged("ExamCentre_ExamCentreLK")
+                Me.RaisePropertyChanged("ExamCentre_ExamBoardCentreLK")
             End If
             ' This runs whether or not ChangePropertyValue reported a change. Writing the
             ' current value again still marks the model, the parent collection and this line
