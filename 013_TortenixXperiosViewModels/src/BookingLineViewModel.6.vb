@@ -194,7 +194,6 @@ Partial Public Class BookingLineViewModel
             Dim _before As Boolean = (LinkedHireRemission.HasValue)
             Select Case value
                 Case True
-                    LinkedHireRemission = Nothing
                 Case False
                     LinkedHireRemission = Nothing
             End Select
