@@ -608,7 +608,7 @@ Partial Public Class BookingLineViewModel
 				If Me.ChangePropertyValue(Me.ItemModel.AdditionalInformationForm, value, "AdditionalInformationForm") = True Then
 					Me.RaisePropertyChanged("AdditionalInformationForm")
 					Me.RaisePropertyChanged("AdditionalInformationForm_Visible")
-					Me.RaisePropertyChanged("AdditionalInformationForm_AdditionalInformationFormLK")
+					Me.RaisePropertyChanged("AdditionalInformationForm_TortenixFormLK")
 				End If
 
 				Me.ItemModel.MarkAsModified()
