@@ -150,7 +150,7 @@ Partial Public Class BookingPupilViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Gender_GenderLK?.SelfIdentify
+                Return If(Gender_GenderLK?.SelfIdentify, False)
             End If
         End Get
     End Property
@@ -299,7 +299,7 @@ Partial Public Class BookingPupilViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return MedicalInformationForm_TortenixFormLK?.TortenixFormType
+                Return If(MedicalInformationForm_TortenixFormLK?.TortenixFormType, 0)
             End If
         End Get
     End Property
@@ -456,7 +456,7 @@ Partial Public Class BookingPupilViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return MedicalInformationForm_TortenixFormLK?.AllowTeacherToView
+                Return If(MedicalInformationForm_TortenixFormLK?.AllowTeacherToView, False)
             End If
         End Get
     End Property
