@@ -35,9 +35,11 @@ Partial Public Class BookingPupilViewModel
 
             ' Load linked tables
             Dim replyContext = Await LoadLinkedTablesAsync()
+            If Not replyContext.Success Then Return replyContext
 
             ' Fire after get item function to allow customization to set initial values
             replyContext = Await AfterGetItemAsync()
+            If Not replyContext.Success Then Return replyContext
 
             ' Cleared after AfterGetItemAsync, so initial values set there do not count as edits.
             Modified = False
