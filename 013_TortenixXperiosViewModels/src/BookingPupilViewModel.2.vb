@@ -744,8 +744,6 @@ Partial Public Class BookingPupilViewModel
 			Dim OldValue As Boolean = Contact2RelationshipType.HasValue
 			If value = False Then
 				Contact2RelationshipType = Nothing
-			Else
-				Contact2RelationshipType = Nothing
 			End If
 			RaisePropertyChanged("Contact2RelationshipType_IsChecked")
 			RaisePropertyChanged("Contact2RelationshipType_Visible")
