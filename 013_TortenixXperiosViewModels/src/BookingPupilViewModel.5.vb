@@ -565,7 +565,7 @@ Partial Public Class BookingPupilViewModel
                     ' MedicalInformationForm_Visible depends on HasValue, so it is raised
                     ' together with the value.
                     RaisePropertyChanged("MedicalInformationForm_Visible")
-                    RaisePropertyChanged("MedicalInformationForm_MedicalInformationFormLK")
+                    RaisePropertyChanged("MedicalInformationForm_TortenixFormLK")
                 End If
                 ItemModel.MarkAsModified()
                 If Attached = True Then ParentCollection.Modified = True
