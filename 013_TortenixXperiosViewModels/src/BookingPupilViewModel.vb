@@ -1011,7 +1011,7 @@ Partial Public Class BookingPupilViewModel
          ' Taken before the assignment below, so the modified record holds the checked state from
          ' before this set.
          Dim savedValue As Boolean = Contact1RelationshipType.HasValue
-         If Not value Then Contact1RelationshipType = Nothing Else Contact1RelationshipType = Nothing
+         If Not value Then Contact1RelationshipType = Nothing
          ' Notifies the checkbox binding on every set, whether or not the value changed.
          RaisePropertyChanged("Contact1RelationshipType_IsChecked")
          RaisePropertyChanged("Contact1RelationshipType_Visible")
