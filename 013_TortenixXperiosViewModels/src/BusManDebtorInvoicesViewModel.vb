@@ -445,8 +445,10 @@ Public Class BusManDebtorInvoicesViewModel : Inherits DialogViewModel
                 Else
                     Await LoadInvoicesAsync()
                 End If
+                ReplyContext = New CommandReplyContext(True)
             Case "OpenContact"
                 Await PopoutContactViewAsync()
+                ReplyContext = New CommandReplyContext(True)
             Case Else
                 ' If() here short-circuits. The communication handler only runs when the
                 ' ledger collection returns Nothing for this command.
