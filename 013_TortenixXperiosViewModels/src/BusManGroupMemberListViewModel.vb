@@ -281,12 +281,25 @@ Public Class BusManGroupMemberListViewModel
             If Me.ChangePropertyValue(Of KeyValuePair(Of String, String))(Me.m_SelectedFilter, Value) Then
                 ' The load is not awaited, so the change notification below is raised before the
                 ' members for the new status have been read.
-                Task.Run(Async Function() As Task
-                             Await Me.SetFilterAsync()
-                         End Function)
+                Me.QueueFilterLoad()
                 RaisePropertyChanged("SelectedFilter")
             End If
         End Set
     End Property
+
+    Private m_FilterLoadTask As Task
+    ' Runs filter loads one after another on the calling context, so each starts after the
+    ' previous one has finished. Exceptions are raised on the calling context.
+    Private Async Sub QueueFilterLoad()
+        Dim previous As Task = Me.m_FilterLoadTask
+        Dim current As New TaskCompletionSource(Of Boolean)
+        Me.m_FilterLoadTask = current.Task
+        Try
+            If previous IsNot Nothing Then Await previous
+            Await Me.SetFilterAsync()
+        Finally
+            current.SetResult(True)
+        End Try
+    End Sub
 
 End Class
