@@ -219,7 +219,7 @@ Public Class BusManGroupMemberRemissionSubsidyApprovalListViewModel : Inherits D
     Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
         'Save the pupil service type changes
         Dim reply As ServerReplyContext = Await Me.PupilActivityViewModelCollection.UpdateListAsync(DataEnums.ObjectStateActionEnum.Update)
-        If reply.Success Then
+        If reply.Success AndAlso Me.ContactActivityViewModelCollection IsNot Nothing Then
             'Save the new activities that have been added
             reply = Await Me.ContactActivityViewModelCollection.UpdateListAsync(DataEnums.ObjectStateActionEnum.Update)
         End If
