@@ -178,15 +178,31 @@ Public Class BusManHireListViewModel
 
     Private m_SelectedFilter As KeyValuePair(Of String, String)
 
+    Private m_FilterLoadTask As Task
+    ' Runs filter loads one after another on the calling context, so each starts after the
+    ' previous one has finished and the rows of two statuses are never mixed.
+    Private Async Sub ApplyFilter()
+        Dim previous As Task = m_FilterLoadTask
+        Dim current As New TaskCompletionSource(Of Boolean)
+        m_FilterLoadTask = current.Task
+        Try
+            If previous IsNot Nothing Then Await previous
+            Await SetFilterAsync()
+        Finally
+            current.SetResult(True)
+        End Try
+    End Sub
+
     Private Async Function SetFilterAsync() As Task
-        Dim callResult = Await PupilActivityViewModelCollection.HireLookupByStatusAsync(SelectedFilter.Value)
+        Dim filterValue As String = SelectedFilter.Value
+        Dim callResult = Await PupilActivityViewModelCollection.HireLookupByStatusAsync(filterValue)
         Dim reply = callResult
         If Not reply.Success Then
             DisplayErrorMessage("Read Hire List", reply.ErrorContext)
         Else
             ' Filter changes only when the lookup succeeds. On failure the error is shown and the
             ' collection keeps its previous Filter.
-            PupilActivityViewModelCollection.Filter = SelectedFilter.Value
+            PupilActivityViewModelCollection.Filter = filterValue
         End If
         ' Runs on both paths so the toolbar matches whatever the list now holds.
         ToolbarCoordinator.RefreshToolbarOnce()
@@ -267,11 +283,9 @@ Public Class BusManHireListViewModel
         Set(value As KeyValuePair(Of String, String))
             Dim oldvalue As KeyValuePair(Of String, String) = m_SelectedFilter
             If ChangePropertyValue(m_SelectedFilter, value) Then
-                ' The filter load is started on the thread pool and not awaited, so the setter
+                ' The filter load is started on the calling thread and not awaited, so the setter
                 ' returns at once and PropertyChanged is raised before the hire lookup finishes.
-                Call Task.Run(Async Function()
-                                  Await SetFilterAsync()
-                              End Function)
+                ApplyFilter()
                 RaisePropertyChanged()
             End If
         End Set
