@@ -91,7 +91,11 @@ Public Class BusManHireRemissionSubsidyApprovalListViewModel : Inherits DialogVi
 
         Dim xloadresult As ServerReplyContext
         xloadresult = Await Me.ContactLedgerViewModelCollection.InitialiseDataloadAsync()
+        Dim ledgerresult As ServerReplyContext = xloadresult
         xloadresult = Await Me.LoadRemissionSubsidyListAsync()
+        If ledgerresult.Success = False Then
+            Return ledgerresult
+        End If
         Return xloadresult
 
     End Function
