@@ -1,3 +1,4 @@
+Imports System.Threading
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 ''' <summary>
@@ -127,19 +128,31 @@ Public Class BusManJournalViewModel
 
     End Function
 
+    Private ReadOnly m_LoadLock As New SemaphoreSlim(1, 1)
+    Private m_LoadVersion As Integer
+
     Public Async Function LoadJournalListAsync() As Task
 
-        ' Type and status filters are pushed into the collection by their setters before they
-        ' start a reload. Only the dates are passed here.
-        Dim Result As ServerReplyContext = Await Contact_ActivityJournalViewModelCollection.InitialLoadForDateRangeAsync(FromDate, ToDate)
+        ' Loads run one at a time. A load that a newer request has overtaken is skipped.
+        Dim Version As Integer = Interlocked.Increment(m_LoadVersion)
+        Await m_LoadLock.WaitAsync()
+        Try
+            If Version <> Volatile.Read(m_LoadVersion) Then Return
 
-        ' On failure the list is not refreshed, so the rows from the previous load stay visible.
-        If Not Result.Success Then
-            DisplayErrorMessage("Read Journals", Result.ErrorContext, True)
-        Else
-            Contact_ActivityJournalViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.First)
-            ToolbarCoordinator.RefreshToolbarOnce()
-        End If
+            ' Type and status filters are pushed into the collection by their setters before they
+            ' start a reload. Only the dates are passed here.
+            Dim Result As ServerReplyContext = Await Contact_ActivityJournalViewModelCollection.InitialLoadForDateRangeAsync(FromDate, ToDate)
+
+            ' On failure the list is not refreshed, so the rows from the previous load stay visible.
+            If Not Result.Success Then
+                DisplayErrorMessage("Read Journals", Result.ErrorContext, True)
+            Else
+                Contact_ActivityJournalViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.First)
+                ToolbarCoordinator.RefreshToolbarOnce()
+            End If
+        Finally
+            m_LoadLock.Release()
+        End Try
 
     End Function
 
