@@ -233,6 +233,7 @@ Public Class BusManSLAListViewModel
         ' leaves it Nothing when no available year has the current academic year number, so
         ' nothing is selected.
         Me.m_LKAcademicYearViewModel = AvailableAcademicYearLK.Where(Function(x) x.AcademicYearNo = XperiosViewModel.CurrentAcademicYearNo).FirstOrDefault
+        RaisePropertyChanged("LKAcademicYearViewModel")
         Return New ServerReplyContext()
     End Function
 #End Region
