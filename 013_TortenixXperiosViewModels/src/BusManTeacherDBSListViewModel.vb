@@ -16,6 +16,7 @@ Public Class BusManTeacherDBSListViewModel : Inherits DialogViewModel
         End Set
     End Property
     Private m_ShowVenueDetail As Boolean
+    Private ReadOnly m_DBSListLock As New Object
     Private m_ShowDBSTracking As Boolean
     Public Property ShowDBSTracking As Boolean
         Get
@@ -243,8 +244,10 @@ Public Class BusManTeacherDBSListViewModel : Inherits DialogViewModel
         ' If the load fails, the current rows are left as they are.
         If ReplyContext.Success Then
             ' The list is cleared before loading so rows from an earlier load don't remain.
-            Teacher_SelectTeacherDBSInfoViewModelCollection.FilteredViewModelList.Clear()
-            Teacher_SelectTeacherDBSInfoViewModelCollection.FilteredViewModelList.Load(ReplyContext.ModelList)
+            SyncLock m_DBSListLock
+                Teacher_SelectTeacherDBSInfoViewModelCollection.FilteredViewModelList.Clear()
+                Teacher_SelectTeacherDBSInfoViewModelCollection.FilteredViewModelList.Load(ReplyContext.ModelList)
+            End SyncLock
         End If
 
     End Function
