@@ -7,6 +7,7 @@ Public Class BusManTeacherPayApprovalViewModel
 
 #Region "Declarations"
     Private LoadingItems As Boolean
+    Private AcceptedPayClaims As New System.Collections.Generic.HashSet(Of TeacherPayClaim_SelectPayClaimApprovalsViewModel)
 #End Region
 
 #Region "Properties"
@@ -192,8 +193,8 @@ Public Class BusManTeacherPayApprovalViewModel
                     Dim serverReplyContext As ServerReplyContext
 
                     ' Modified is cleared only when every flagged claim succeeds. After a
-                    ' failure the flags stay set, so saving again resends all flagged claims,
-                    ' including those already accepted.
+                    ' failure the flags stay set, and saving again sends only the flagged
+                    ' claims not yet accepted.
                     serverReplyContext = Await SaveDataAsync()
 
                     If Not serverReplyContext.Success Then
@@ -246,6 +247,8 @@ Public Class BusManTeacherPayApprovalViewModel
         ' sent before it stay sent and later ones are not tried.
         For Each teacherPayClaimApprovalViewModel As TeacherPayClaim_SelectPayClaimApprovalsViewModel In TeacherPayClaim_SelectPayClaimApprovalsViewModelCollection.VmList.Where(Function(x) x.PayclaimProcessed)
 
+            If AcceptedPayClaims.Contains(teacherPayClaimApprovalViewModel) Then Continue For
+
             serverReplyContext = Await teacherPayClaimApprovalViewModel.ProcessPayClaimAsync()
 
             If Not serverReplyContext.Success Then
@@ -253,6 +256,8 @@ Public Class BusManTeacherPayApprovalViewModel
                 Return serverReplyContext
 
             End If
+
+            AcceptedPayClaims.Add(teacherPayClaimApprovalViewModel)
 
         Next
 
