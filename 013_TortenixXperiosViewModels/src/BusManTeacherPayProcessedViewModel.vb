@@ -51,6 +51,7 @@ Public Class BusManTeacherPayProcessedViewModel
 
 
                 'We are to get the processed claims here
+                If value Is Nothing Then Exit Property
                 Task.Run(
                     Async Function()
                         ' The toolbar is refreshed before and after the load because the Excel
