@@ -287,6 +287,8 @@ Public Class BusManTuitionApplicantListViewModel
             Return (ServerReply)
         End If
 
+        Dim HireReply As ServerReplyContext = Nothing
+
         ' Every list item is cast to TuitionApplicantViewModel; any other item type throws
         ' here.
         For Each TuitionApplicant As TuitionApplicantViewModel In PupilActivityViewModelCollection.VmList
@@ -298,17 +300,22 @@ Public Class BusManTuitionApplicantListViewModel
                     ServerReply = Await TuitionApplicant.HireViewModelCollection.UpdateListAsync(ObjectStateActionEnum.AutoSave)
                     If (Not ServerReply.Success) Then
                         DisplayErrorMessage("Update Hire Changes", ServerReply.ErrorContext, False, Nothing)
+                        HireReply = ServerReply
                     End If
                 End If
             End If
         Next
 
-        ' This reply replaces any hire reply, so the caller sees only the applicant and
-        ' contact results.
+        ' A failed hire reply is kept aside and returned once contact activity has been
+        ' saved.
         ServerReply = Await ContactActivityViewModelCollection.UpdateListAsync(ObjectStateActionEnum.AutoSave)
         If (Not ServerReply.Success) Then
             DisplayErrorMessage("Update Contact Activity", ServerReply.ErrorContext, True, Nothing)
             Return (ServerReply)
+        End If
+
+        If HireReply IsNot Nothing Then
+            Return (HireReply)
         End If
 
         Return (ServerReply)
@@ -375,7 +382,7 @@ Public Class BusManTuitionApplicantListViewModel
                     New KeyValuePair(Of String, String)(XperiosLanguage.GetLanguageString("ValidationRequired", "Validation Required"), "V"),
                     New KeyValuePair(Of String, String)(XperiosLanguage.GetLanguageString("Waiting", "Waiting"), "W"),
                     New KeyValuePair(Of String, String)(XperiosLanguage.GetLanguageString("Considering", "Considering"), "L"),
-                    New KeyValuePair(Of String, String)(XperiosLanguage.GetLanguageString("Teacher Accepted", "TeacherAccepted"), "T"),
+                    New KeyValuePair(Of String, String)(XperiosLanguage.GetLanguageString("TeacherAccepted", "Teacher Accepted"), "T"),
                     New KeyValuePair(Of String, String)(XperiosLanguage.GetLanguageString("OfferDeclined", "Offer Declined"), "D"),
                     New KeyValuePair(Of String, String)(XperiosLanguage.GetLanguageString("OfferPlaced", "Offer Placed"), "O"),
                     New KeyValuePair(Of String, String)(XperiosLanguage.GetLanguageString("ModificationRequested", "Modification Requested"), "M"),
@@ -395,6 +402,8 @@ Public Class BusManTuitionApplicantListViewModel
 
     Private m_FilterList As List(Of KeyValuePair(Of String, String))
 
+    Private ReadOnly m_FilterLoadLock As New System.Threading.SemaphoreSlim(1, 1)
+
     Private m_SelectedFilter As KeyValuePair(Of String, String)
     Public Property SelectedFilter As KeyValuePair(Of String, String)
         Get
@@ -403,14 +412,22 @@ Public Class BusManTuitionApplicantListViewModel
         Set(ByVal Value As KeyValuePair(Of String, String))
             If ChangePropertyValue(m_SelectedFilter, Value, "") Then
                 ' The reload is not awaited. The setter returns and raises the change before
-                ' the list is replaced, and a load started earlier can still be running.
-                Task.Run(Async Function()
-                             Await SetFilterAsync()
-                         End Function)
+                ' the list is replaced; loads run one after another on the calling thread.
+                ReloadFilter()
                 RaisePropertyChanged("SelectedFilter")
             End If
         End Set
     End Property
+
+    Private Async Sub ReloadFilter()
+        ' Loads run one at a time, and each reads the current SelectedFilter when it starts.
+        Await m_FilterLoadLock.WaitAsync()
+        Try
+            Await SetFilterAsync()
+        Finally
+            m_FilterLoadLock.Release()
+        End Try
+    End Sub
 
 
 #End Region
