@@ -290,6 +290,7 @@ Public Class CampaignViewModel
 		Dim CampaignProxy As New CampaignProxy(UseMaster, False)
 		If ItemModel.IsAddedOrModifiedOrDeleted Then
 			ServerReplyContext = Await BeforeUpdateUserCodeAsync()
+			If ServerReplyContext.Success = False Then Return ServerReplyContext
 			' UpdateStages counts this step before the server call, and UpdateProgress counts
 			' it once the call returns, whether or not it succeeded.
 			UpdateStages += 1
@@ -366,12 +367,12 @@ Public Class CampaignViewModel
 			End If
 		ElseIf ItemModel.WasDeleted Then
 			Dim LKViewModel As LKCampaignViewModel = Nothing
-			If LKCampaignViewModelCollection IsNot Nothing Then
+			If LKCampaignViewModelCollection IsNot Nothing AndAlso LKCampaignViewModelCollection.VMLK IsNot Nothing Then
 				LKViewModel = LKCampaignViewModelCollection.VMLK.
 							  Where(Function(Item) Item.ID = Me.Campaign).
 							  FirstOrDefault
-				Dim LKModel = LKViewModel.LKCampaignModel
-				LKCampaignViewModelCollection.VMLK.Remove(LKViewModel)
+				Dim LKModel = LKViewModel?.LKCampaignModel
+				If LKViewModel IsNot Nothing Then LKCampaignViewModelCollection.VMLK.Remove(LKViewModel)
 				' After the removal, the current item is cleared when no filtered entries
 				' remain. Otherwise the selection is reset to -1.
 				If LKCampaignViewModelCollection.VMFilteredLK.Count = 0 Then
