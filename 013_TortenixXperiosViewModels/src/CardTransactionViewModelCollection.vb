@@ -734,6 +734,7 @@ Public Class CardTransactionViewModelCollection
 				' new records.
 				If Not Me.VmList.Any(Function(x) x.CardTransaction = dbitem.ID) Then
 					Dim vm As New CardTransactionViewModel(Me, True, Nothing, New LKCardTransactionViewModel With {.LKCardTransactionModel = dbitem}, False)
+					Await vm.InitialiseDataloadAsync()
 				End If
 			Next
 			' After the merge the first record becomes current.
