@@ -118,8 +118,10 @@ Partial Public Class CentreViewModel
                 VMDelete = (From VMItem In LKCentreViewModelCollection.VMLK
                             Where VMItem.ID = CentreID).FirstOrDefault
 
-                Dim LKCentre = VMDelete.LKCentreModel
-                LKCentreViewModelCollection.VMLK.Remove(VMDelete)
+                If VMDelete IsNot Nothing Then
+                    Dim LKCentre = VMDelete.LKCentreModel
+                    LKCentreViewModelCollection.VMLK.Remove(VMDelete)
+                End If
 
                 'Check if any items left in the collection (after the filter)
                 If LKCentreViewModelCollection.VMFilteredLK.Count = 0 Then
