@@ -13,7 +13,7 @@ Partial Public Class CentreViewModel
 
         ' The prospectus collection stays Nothing until the Prospectus tab first loads, so its
         ' items are saved only once that tab has been opened.
-        If ProspectusItemViewModelCollection IsNot Nothing Then
+        If Reply.Success AndAlso ProspectusItemViewModelCollection IsNot Nothing Then
             Reply = Await ProspectusItemViewModelCollection.UpdateListAsync(ObjectStateActionEnum.AfterUpdate)
             If Reply.Success Then
                 ' The list is refreshed only after a successful save, so a failed save leaves
