@@ -103,6 +103,7 @@ ExitFunction:
             ' below still runs.
             If Me.ItemModel.IsAddedOrModifiedOrDeleted Then
                 StageResultContext = Await BeforeUpdateUserCodeAsync()
+                If Not StageResultContext.Success Then Return StageResultContext
 
                 UpdateStages += 1
 
