@@ -220,7 +220,7 @@ Partial Public Class CentreViewModel
                 If ChangePropertyValue(ItemModel.Manager, value, "Manager") Then
                     RaisePropertyChanged("Manager")
                     RaisePropertyChanged("Manager_Visible")
-                    RaisePropertyChanged("Manager_ManagerLK")
+                    RaisePropertyChanged("Manager_TeacherLK")
                 End If
                 PropertyModified(Of Guid?) _
                    ("Manager", xOriginal, True)
