@@ -52,7 +52,7 @@ Public Class ClipboardContent
 
   Public ReadOnly Property Name As String
     Get
-      ' TextRTF, ClipboardError and Unknown have no case of their own and all show as "Unknown".
+      ' ClipboardError and Unknown have no case of their own and both show as "Unknown".
       Select Case ClipboardObjectType
         Case ClipboardObjectTypeEnum.AudioStream
           Return "Audio"
@@ -71,6 +71,9 @@ Public Class ClipboardContent
 
         Case ClipboardObjectTypeEnum.TextHTML
           Return "HTML"
+
+        Case ClipboardObjectTypeEnum.TextRTF
+          Return "RTF"
 
         Case ClipboardObjectTypeEnum.TextPlain
           Return "Text"
