@@ -242,7 +242,7 @@ Partial Public Class CommunicationsViewModel
 
     Public ReadOnly Property SendSMS_Label As String
         Get
-            Return XperiosLanguage.GetLanguageString("SendText", "SendAsync SMS")
+            Return XperiosLanguage.GetLanguageString("SendText", "Send SMS")
         End Get
     End Property
 
@@ -499,10 +499,11 @@ Partial Public Class CommunicationsViewModel
         'Set Email & SMS List when recipients change
 
         Select Case PropertyName
-            ' Only the mail view is raised here. RemoveRecipiant also raises
-            ' SelectedSMSRecipients because both views come from Recipients.
+            ' Both the mail and SMS views are raised here, as in RemoveRecipiant,
+            ' because both views come from Recipients.
             Case NameOf(Recipients)
                 RaisePropertyChanged(NameOf(SelectedMailRecipients))
+                RaisePropertyChanged(NameOf(SelectedSMSRecipients))
             Case NameOf(CcMailRecipients)
                 RaisePropertyChanged(NameOf(SelectedCcMailRecipients))
             ' Unlike To and Cc, a Bcc change also refreshes the toolbar.
