@@ -15,8 +15,8 @@ Partial Public Class CommunicationsViewModel
     ''' </summary>
     Private Async Function SendMailAsync() As Task
 
-        ' Cleared so that only invitation templates carry tags. The merge branch passes its
-        ' field list instead, but every journal row still copies this value.
+        ' Cleared so that only invitation templates and merge sends carry tags. The merge
+        ' branch sets it to its field list, and every journal row copies this value.
         SubstitutionTags = ""
 
         Dim J_model As Xperios.Models.ContactActivityModel = Nothing
@@ -110,8 +110,7 @@ Partial Public Class CommunicationsViewModel
                         Using geBlobProxy As New ContactProxy
                             Dim Response = Await geBlobProxy.GetContactModelAsync(jrecipient.ContactID)
 
-                            ' If the contact lookup fails, that recipient is still sent, but
-                            ' with empty values and no error shown.
+                            ' If the contact lookup fails, an error is shown and the send stops.
                             If Response.Success = True Then
                                 Dim ContactModelItem = Response.Model
 
@@ -124,6 +123,9 @@ Partial Public Class CommunicationsViewModel
                                     End If
                                 Next
 
+                            Else
+                                DisplayErrorMessage("Send Email", $"An error occurred while sending the email to {jrecipient.RecipiantName}: {Response.ErrorContext.Message}", True)
+                                Return
                             End If
                         End Using
 
@@ -134,8 +136,10 @@ Partial Public Class CommunicationsViewModel
                 Next
 
 
-                ' This constant is also written as EmailTemplateType on every journal row
-                ' below.
+                SubstitutionTags = SelectedMergeFields
+
+                ' With no template selected, this constant is also written as
+                ' EmailTemplateType on every journal row below.
                 J_model = Xperios.Models.ContactActivityModel.CreateContactActivityModel(XperiosViewModel.CurrentUserModel.UserID,
                                                                        FromEmail.Email,
                                                                        SelectedMailRecipients.Select(Function(x) x.CommunicationInfoModel).ToList(),
@@ -194,7 +198,7 @@ Partial Public Class CommunicationsViewModel
                         .Recipient = nItm.Recipient,
                         .SubstitutionValues = nItm.SubstitutionValues,
                         .FromUserName = $"{XperiosViewModel.CurrentUserModel.ContactModel.FirstName} {XperiosViewModel.CurrentUserModel.ContactModel.LastName}",
-                        .EmailTemplateType = 999999,
+                        .EmailTemplateType = If(SelectedTemplate IsNot Nothing, CInt(SelectedTemplate.TemplateType), 999999),
                         .SubstitutionTags = SubstitutionTags
                         }
 
