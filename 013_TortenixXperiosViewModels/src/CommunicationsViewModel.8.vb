@@ -68,6 +68,7 @@ Partial Public Class CommunicationsViewModel
                     ' item and are listed by name instead.
                     If r.Mobile <> "" Then
                         Dim subVals As String = ""
+                        Dim isFirstValue As Boolean = True
                         If UsedPropertyNames IsNot Nothing Then
 
                             Using vContactProxy As New ContactProxy
@@ -83,8 +84,9 @@ Partial Public Class CommunicationsViewModel
                                         ' Values are joined with "|" in the order of
                                         ' UsedPropertyNames, so "Ann" then "Smith" gives
                                         ' "Ann|Smith".
-                                        If subVals = "" Then
+                                        If isFirstValue Then
                                             subVals = userPropertyValue
+                                            isFirstValue = False
                                         Else
                                             subVals = subVals & "|" & userPropertyValue
                                         End If
