@@ -603,9 +603,9 @@ Partial Public Class CommunicationsViewModel
            Set(ByVal value As HTMLTemplate)
                If Me.ChangePropertyValue(Of HTMLTemplate)(m_SelectedTemplate, value) Then
                    ' The template's HTML replaces HTMLBody before SelectedTemplate is announced.
-                   ' Whatever was in the body is overwritten on every change of template, and the
+                   ' Whatever was in the body is overwritten whenever a template is chosen, and the
                    ' new body is already in place when listeners react.
-                   HTMLBody = value.HTML
+                   If value IsNot Nothing Then HTMLBody = value.HTML
                    RaisePropertyChanged("SelectedTemplate")
                End If
            End Set
@@ -648,16 +648,16 @@ Partial Public Class CommunicationsViewModel
                    End If
 
                Else
-                   If SelectedSMSRecipients Is Nothing Then
+                   If Me.Recipients Is Nothing Then
                        ' Length after removing every "{" and "}", integer-divided by 160, plus
                        ' one. Any length from 0 to 159 gives 1, 160 gives 2 and 320 gives 3.
                        ' Braces do not count, so "Hi {Name}" counts as 7 characters.
                        Return (SMSText.Replace("{", "").Replace("}", "").Length \ 160) + 1
                    Else
-                       ' The per-message figure is multiplied by Recipients.Count, the whole list
-                       ' rather than only the selected entries. For example, 200 characters and 4
+                       ' The per-message figure is multiplied by the number of selected recipients
+                       ' that have a mobile number. For example, 200 characters and 4 such
                        ' recipients give 2 * 4 = 8.
-                       Return ((SMSText.Replace("{", "").Replace("}", "").Length \ 160) + 1) * Recipients.Count
+                       Return ((SMSText.Replace("{", "").Replace("}", "").Length \ 160) + 1) * SelectedSMSRecipients.Count
                    End If
                End If
            End Get
