@@ -659,7 +659,7 @@ Partial Public Class ConfigurationViewModel
                 ' In view mode, visibility depends on HasValue, so a change of value must also
                 ' refresh the _Visible binding.
                 RaisePropertyChanged("PupilConsent1ServiceType_Visible")
-                RaisePropertyChanged("PupilConsent1ServiceType_PupilConsent1ServiceTypeLK")
+                RaisePropertyChanged("PupilConsent1ServiceType_ServiceTypeLK")
             End If
             Me.PropertyModified("PupilConsent1ServiceType", OldValue, True)
         End Set
