@@ -353,7 +353,7 @@ Partial Public Class ConfigurationViewModel
             ' Design mode returns 1 rather than 0, because the View-mode rule treats 0 as empty
             ' and would hide the field.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return PupilConsent2ServiceType_ServiceTypeLK?.MultiActivityDiscountValue
+            Return If(PupilConsent2ServiceType_ServiceTypeLK?.MultiActivityDiscountValue, 0.0F)
         End Get
     End Property
 
