@@ -442,8 +442,8 @@ Partial Public Class ConfigurationViewModel
     Public ReadOnly Property PupilConsent3ServiceType_BookingType As Integer
         Get
             ' CInt(Nothing) is 0, so in design mode the booking type reads as 0 and formats as
-            ' "Individual". Because 425 treats 0 as empty, the field is hidden in design mode
-            ' whenever the view mode is View.
+            ' "Individual". The View-mode check at 425 hides the field only when no service
+            ' type is loaded.
             If Bootstrapper.IsDesignMode Then Return CInt(Nothing)
             Return If(PupilConsent3ServiceType_ServiceTypeLK?.BookingType, 0)
         End Get
@@ -493,9 +493,8 @@ Partial Public Class ConfigurationViewModel
                     If ViewMode = ViewModeEnum.View Then
                         ' 0 is both the value used when PupilConsent3ServiceType_ServiceTypeLK is
                         ' Nothing and the code that 397 formats as "Individual". With no user
-                        ' rule, a View-mode screen hides this field for a stored Individual
-                        ' booking type as well as for a missing lookup.
-                        If PupilConsent3ServiceType_BookingType = 0 Then
+                        ' rule, a View-mode screen hides this field only for a missing lookup.
+                        If PupilConsent3ServiceType_ServiceTypeLK Is Nothing Then
                             Return False
                         Else
                             Return True
