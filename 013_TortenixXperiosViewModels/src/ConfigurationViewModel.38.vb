@@ -434,8 +434,8 @@ Partial Public Class ConfigurationViewModel
     <VSEditor("tblServiceType", "BookingType")>
     Public ReadOnly Property PupilConsent4ServiceType_BookingType As Integer
         Get
-            ' The design sample 0 formats as "Individual". Under the Display-mode rule it
-            ' also hides the field.
+            ' The design sample 0 formats as "Individual". The Display-mode rule hides the
+            ' field only when no service type is loaded.
             If Bootstrapper.IsDesignMode Then Return 0
             Return PupilConsent4ServiceType_ServiceTypeLK?.BookingType
         End Get
@@ -479,7 +479,7 @@ Partial Public Class ConfigurationViewModel
     Public ReadOnly Property PupilConsent4ServiceType_BookingType_Visible As Boolean
         Get
             ' An explicit user-code result wins. Under Notspecified the rule below hides
-            ' booking type 0 in Display mode.
+            ' the field in Display mode only when no service type is loaded.
             Select Case UserCodeCheckVisibility("PupilConsent4ServiceType_BookingType")
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -490,7 +490,7 @@ Partial Public Class ConfigurationViewModel
                     Select Case ViewMode
                         Case UpdateFormMode.Display
                             ' Display mode
-                            If Me.PupilConsent4ServiceType_BookingType = 0 Then
+                            If Me.PupilConsent4ServiceType_ServiceTypeLK Is Nothing Then
                                 Return False
                             Else
                                 'always show
