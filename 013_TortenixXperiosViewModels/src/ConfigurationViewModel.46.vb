@@ -825,7 +825,7 @@ Partial Public Class ConfigurationViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000") 'fudge
             Else
-                Return PupilConsent6ServiceType_ServiceTypeLK?.LedgerCode
+                Return If(PupilConsent6ServiceType_ServiceTypeLK?.LedgerCode, Guid.Empty)
             End If
         End Get
     End Property
