@@ -105,7 +105,7 @@ Partial Public Class ConfigurationViewModel
         Get
             ' Built from EnsembleFramework_Label, so any change to that label's text or key
             ' shows up here as well.
-            Return EnsembleFramework_Label + XperiosLanguage.GetLanguageString("SupportModules_Label", "required to support any module")
+            Return EnsembleFramework_Label + " " + XperiosLanguage.GetLanguageString("SupportModules_Label", "required to support any module")
         End Get
     End Property
 #End Region
@@ -464,6 +464,8 @@ Partial Public Class ConfigurationViewModel
         Set(value As Boolean)
             If ChangePropertyValue(m_VisionIsSelected, value, "") Then
                 RaisePropertyChanged(NameOf(VisionIsSelected))
+                SetModules()
+                Modified = True
             End If
         End Set
     End Property
