@@ -91,7 +91,7 @@ Partial Public Class ConfigurationViewModel
         Select Case PropertyName
             ' Text is appended to whatever FormattedValue already holds, unlike the sibling
             ' discount case, which replaces it. For a CalculationOrder other than 1 or 2
-            ' nothing is appended, but True is still returned.
+            ' nothing is appended and False is returned.
             Case "CalculationOrder"
                 If CalculationOrder = 1 Then
                     FormattedValue &= "Option 1 = Apply any Sibling Discount, Pupil Remission, "
@@ -105,6 +105,8 @@ Partial Public Class ConfigurationViewModel
                         FormattedValue &= "Bursary 1, Bursary 2, "
                     End If
                     FormattedValue &= "Sibling Discount, Discount "
+                Else
+                    Return False
                 End If
 
                 Return True
@@ -436,13 +438,13 @@ Partial Public Class ConfigurationViewModel
             For Each language As LanguageViewModel In LanguageViewModelCollection.VmList
 
                 If language.ItemModel Is Nothing Then    'This will occur when there are no languages on the server
-                    ' One background task is started per language and is not awaited.
-                    ' ViewModeChanged returns before the items arrive, and InitCallback runs
-                    ' on a thread pool thread.
-                    Task.Run(Async Function()
-                                 InitCallback(True, Await language.GetItem())
+                    ' Each language is loaded without blocking. ViewModeChanged returns
+                    ' before the items arrive, and InitCallback runs on the calling context.
+                    Dim loadLanguage As Action = Async Sub()
+                                                     InitCallback(True, Await language.GetItem())
 
-                             End Function)
+                                                 End Sub
+                    loadLanguage.Invoke()
 
                 End If
 
