@@ -25,8 +25,10 @@ Partial Public Class ConfigurationViewModel
                 rtn = Await BeforeUpdateUserCodeAsync()
                 Me.UpdateStages += 1
 
-                rtn = Await proxy.UpdateConfigurationModelAsync(Me.ItemModel)
-                Me.UpdateProgress += 1
+                If rtn.Success Then
+                    rtn = Await proxy.UpdateConfigurationModelAsync(Me.ItemModel)
+                    Me.UpdateProgress += 1
+                End If
 
                 If rtn.Success Then
                     rtn = Await AfterUpdateUserCodeAsync()
