@@ -19,8 +19,8 @@ Partial Public Class ConfigurationViewModel
 
     Public Overrides Async Function AfterGetItemAsync() As Task(Of ServerReplyContext)
 
-        ' The customer is reloaded only if the dataload initialisation succeeds. The fees reply,
-        ' as the last step, is what gets returned.
+        ' The customer is reloaded only if the dataload initialisation succeeds. A failed customer
+        ' reload is returned; otherwise the fees reply, as the last step, is what gets returned.
         Dim lServerReply = Await CustomerViewModel.InitialiseDataloadAsync()
 
         If lServerReply.Success Then
@@ -50,7 +50,8 @@ Partial Public Class ConfigurationViewModel
 
             GetModules()
 
-            lServerReply = Await GetFeesAndFundingAsync()
+            Dim lFeesReply = Await GetFeesAndFundingAsync()
+            If lServerReply.Success Then lServerReply = lFeesReply
 
         End If
 
@@ -88,7 +89,9 @@ Partial Public Class ConfigurationViewModel
 
             ' Replaced with the saved model so that the API cache refresh below uses this
             ' customer's ID.
-            XperiosViewModel.CurrentCustomerModel = CustomerViewModel.ItemModel
+            If lServerReply.Success Then
+                XperiosViewModel.CurrentCustomerModel = CustomerViewModel.ItemModel
+            End If
         End If
 
         If lServerReply.Success Then
