@@ -66,6 +66,7 @@ Partial Public Class ConfigurationViewModel
         ' If the customer model is Nothing or unchanged, this reply from
         ' BeforeUpdateUserCodeAsync is what the caller gets back.
         SRC = Await Me.CustomerViewModel.BeforeUpdateUserCodeAsync
+        If Not SRC.Success Then Return SRC
 
         Using DP As New CustomerProxy(True)
             'Update Model 
@@ -126,6 +127,7 @@ Partial Public Class ConfigurationViewModel
                 Using DP As New ConnectionManagerProxy
                     'Refresh
                     Dim SRC = Await DP.RefeshAPICache(XperiosViewModel.CurrentCustomerModel.CustomerID)
+                    If Not SRC.Success Then Return New CommandReplyContext("Refresh Keys", SRC.ErrorContext)
                     If SRC.Success Then DisplayMessage("Refresh Keys", "Api Keys have been Refreshed")
 
                 End Using
