@@ -78,7 +78,7 @@ Public Class Configuration_CheckSecurityProtocolsViewModel
         End Get
         Set(value As Boolean)
             Dim OldValue As Boolean = Me.Result.HasValue
-            If (value = False) Then Me.Result = Nothing Else Result = Nothing
+            If (value = False) Then Me.Result = Nothing
             RaisePropertyChanged(NameOf(Result_IsChecked))
             RaisePropertyChanged(NameOf(Result) & "_Visible")
             PropertyModified(Of Boolean)(NameOf(Result_IsChecked), OldValue, True)
