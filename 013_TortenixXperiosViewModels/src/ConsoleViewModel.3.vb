@@ -66,7 +66,8 @@ Partial Public Class ConsoleViewModel
 
 
         'Check WebView2 version
-        If XperiosViewModel.WebView2Version < "129" Then
+        Dim WebView2Major As Integer
+        If Not Integer.TryParse(Split(XperiosViewModel.WebView2Version, ".")(0), WebView2Major) OrElse WebView2Major < 129 Then
             Me.AddNotification(TortenixCoreEnums.NotificationTypeEnum.Message_Notification, $"Tortenix XPERIOS requires WebView2 V129.0.0.0 or later for HTML editing.  Your current version is {XperiosViewModel.WebView2Version}" & vbNewLine & "Plese ensure you have the latest version of Microsoft Edge Installed", "https://vendor.example/system-requirements", Nothing)
         End If
 
