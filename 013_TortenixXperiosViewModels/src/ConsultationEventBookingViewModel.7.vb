@@ -726,13 +726,13 @@ Partial Public Class ConsultationEventBookingViewModel
     End Property
 
     ''' <summary>
-    ''' The property type is a plain Guid, while the lookup is read through a null-conditional.
+    ''' The property type is a plain Guid, so a lookup that is not loaded reads as Guid.Empty.
     ''' </summary>
     <VSEditor("tblTuitionApplicant", "VATCode")>
     Public ReadOnly Property TuitionApplicant_VATCode As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return TuitionApplicant_TuitionApplicantLK?.VATCode
+            Return If(TuitionApplicant_TuitionApplicantLK?.VATCode, Guid.Empty)
         End Get
     End Property
 
