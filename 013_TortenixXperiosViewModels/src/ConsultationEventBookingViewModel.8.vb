@@ -390,7 +390,7 @@ Partial Public Class ConsultationEventBookingViewModel
     Public ReadOnly Property TuitionApplicant_ServiceTypeCategory As Byte
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return TuitionApplicant_TuitionApplicantLK?.ServiceTypeCategory
+            Return If(TuitionApplicant_TuitionApplicantLK?.ServiceTypeCategory, CByte(0))
         End Get
     End Property
 
