@@ -312,7 +312,7 @@ Partial Public Class ConsultationEventBookingViewModel
               If ChangePropertyValue(Of Guid)(Me.ItemModel.ContactID, value, NameOf(ContactID)) Then
                   RaisePropertyChanged("ContactID")
                   ' Refreshes the contact lookup binding that depends on this value.
-                  RaisePropertyChanged("ContactID_ContactIDLK")
+                  RaisePropertyChanged("ContactID_ContactLK")
               End If
               Me.ItemModel.MarkAsModified()
               If Me.Attached Then
