@@ -1025,8 +1025,6 @@ Public Class ConsultationEventBooking_SelectPupilSummaryViewModel
 
             If value = False Then
                 Me.TuitionApplicant = Nothing
-            Else
-                Me.TuitionApplicant = Nothing
             End If
 
             Me.RaisePropertyChanged("TuitionApplicant_IsChecked")
