@@ -1009,7 +1009,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 ' Design mode returns a fixed sample value instead of reading the audition.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                Return Audition_AuditionLK?.ServiceType
+                Return If(Audition_AuditionLK?.ServiceType, Guid.Empty)
 
             End If
         End Get
@@ -1060,7 +1060,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 ' Fixed sample date for the designer.
                 Return CDate("01-Jan-2000")
             Else
-                Return Audition_AuditionLK?.StartDate
+                Return If(Audition_AuditionLK?.StartDate, DateTime.MinValue)
 
             End If
         End Get
