@@ -209,8 +209,6 @@ Partial Public Class ConsultationEventServiceTypeViewModel
             oldValue = ActivityID.HasValue
             If Not value Then
                 ActivityID = Nothing
-            Else
-                ActivityID = Nothing
             End If
             ' The checked state is derived from the value, so it is raised after the value has
             ' been assigned, not before.
