@@ -585,6 +585,8 @@ Public Class ActivityRateLanguageViewModelCollection
 
         If Not LookupsLoaded Then
 
+            Dim LookupSucceeded As Boolean = True
+
             If Not IsDependancyViewModel Then
 
                 Dim ServerReply As ServerLKModelListReplyContext(Of LKLanguageModel) = Nothing
@@ -609,6 +611,7 @@ Public Class ActivityRateLanguageViewModelCollection
                     ' An empty list keeps LanguageLK from being Nothing after a failed
                     ' request.
                     LanguageLK = New List(Of LKLanguageViewModel)
+                    LookupSucceeded = False
 
                 End If
 
@@ -619,11 +622,11 @@ Public Class ActivityRateLanguageViewModelCollection
 
             End If
 
-            LookupsLoaded = True
+            LookupsLoaded = LookupSucceeded
 
         End If
 
-        Return True
+        Return LookupsLoaded
 
     End Function
 
