@@ -703,7 +703,7 @@ Public Class Activity_SelectWaitingApplicationsByContactViewModel
             ' checked state.
             Dim bCurrent As Boolean = AssociatedHireID IsNot Nothing
 
-            AssociatedHireID = If(value, Nothing, CType(Nothing, System.Nullable(Of Guid)))
+            If Not value Then AssociatedHireID = Nothing
 
             RaisePropertyChanged("AssociatedHireID_IsChecked")
             RaisePropertyChanged("AssociatedHireID_Visible")
@@ -813,7 +813,7 @@ Public Class Activity_SelectWaitingApplicationsByContactViewModel
 
             Dim bCurrent As Boolean = Booker IsNot Nothing
 
-            Booker = If(value, Nothing, CType(Nothing, System.Nullable(Of Guid)))
+            If Not value Then Booker = Nothing
 
             RaisePropertyChanged("Booker_IsChecked")
             RaisePropertyChanged("Booker_Visible")
@@ -921,7 +921,7 @@ Public Class Activity_SelectWaitingApplicationsByContactViewModel
 
             Dim bCurrent As Boolean = Debtor IsNot Nothing
 
-            Debtor = If(value, Nothing, CType(Nothing, System.Nullable(Of Guid)))
+            If Not value Then Debtor = Nothing
 
             RaisePropertyChanged("Debtor_IsChecked")
             RaisePropertyChanged("Debtor_Visible")
@@ -1750,7 +1750,7 @@ Public Class Activity_SelectWaitingApplicationsByContactViewModel
 
             Dim bCurrent As Boolean = PupilID IsNot Nothing
 
-            PupilID = If(value, Nothing, CType(Nothing, System.Nullable(Of Guid)))
+            If Not value Then PupilID = Nothing
 
             RaisePropertyChanged("PupilID_IsChecked")
             RaisePropertyChanged("PupilID_Visible")
