@@ -853,8 +853,6 @@ Public Property Booker_IsChecked() As Boolean
     Dim OldValue = Booker.HasValue
     If Not value Then
       Booker = Nothing
-    Else
-      Booker = Nothing
     End If
     Me.RaisePropertyChanged("Booker_IsChecked")
     Me.RaisePropertyChanged("Booker_Visible")
@@ -971,8 +969,6 @@ Public Property Debtor_IsChecked() As Boolean
   Set(ByVal value As Boolean)
     Dim OldValue = Debtor.HasValue
     If Not value Then
-      Debtor = Nothing
-    Else
       Debtor = Nothing
     End If
     Me.RaisePropertyChanged("Debtor_IsChecked")
@@ -1253,10 +1249,9 @@ Public ReadOnly Property HireAvailable_Visible() As Boolean
         Return True
       Case TortenixCoreEnums.CheckVisibilityEnum.Def
         If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-          ' HireAvailable is an Integer?, so when it is Nothing this comparison yields
-          ' Nothing, which If treats as False. A missing value therefore falls to the Else
-          ' branch and is shown in View mode, while an explicit zero is hidden.
-          If HireAvailable = 0 Then
+          ' A missing HireAvailable and an explicit zero both count as empty and are hidden
+          ' in View mode.
+          If HireAvailable.GetValueOrDefault() = 0 Then
             Return False
           Else
             Return True
@@ -1352,8 +1347,6 @@ Public Property InvoiceTransID_IsChecked() As Boolean
   Set(ByVal value As Boolean)
     Dim OldValue = InvoiceTransID.HasValue
     If Not value Then
-      InvoiceTransID = Nothing
-    Else
       InvoiceTransID = Nothing
     End If
     Me.RaisePropertyChanged("InvoiceTransID_IsChecked")
@@ -1842,8 +1835,6 @@ Public Property PupilID_IsChecked() As Boolean
   Set(ByVal value As Boolean)
     Dim OldValue = PupilID.HasValue
     If Not value Then
-      PupilID = Nothing
-    Else
       PupilID = Nothing
     End If
     Me.RaisePropertyChanged("PupilID_IsChecked")
