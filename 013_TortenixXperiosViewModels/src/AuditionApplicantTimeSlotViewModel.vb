@@ -331,9 +331,9 @@ Partial Public Class AuditionApplicantTimeSlotViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ' Before the slot lookup is loaded, the null-conditional yields Nothing, which
-            ' converts to the default Guid. Call
+            ' is replaced by the empty Guid. Call
             ' EnsureAuditionTimeSlot_AuditionTimeSlotLKLoadedAsync first to get real values.
-            Return AuditionTimeSlot_AuditionTimeSlotLK?.Audition
+            Return If(AuditionTimeSlot_AuditionTimeSlotLK?.Audition, Guid.Empty)
         End Get
 
     End Property
@@ -435,8 +435,8 @@ Partial Public Class AuditionApplicantTimeSlotViewModel
     Public ReadOnly Property AuditionTimeSlot_AvailableSpaces() As Byte
         Get
             If Bootstrapper.IsDesignMode Then Return CByte(1)
-            ' Without a loaded slot lookup, Nothing converts to a Byte 0 and does not throw.
-            Return AuditionTimeSlot_AuditionTimeSlotLK?.AvailableSpaces
+            ' Without a loaded slot lookup, Nothing is replaced by 0, so the getter does not throw.
+            Return If(AuditionTimeSlot_AuditionTimeSlotLK?.AvailableSpaces, 0)
         End Get
 
     End Property
@@ -476,7 +476,7 @@ Partial Public Class AuditionApplicantTimeSlotViewModel
     Public ReadOnly Property AuditionTimeSlot_AllocatedSpaces() As Byte
         Get
             If Bootstrapper.IsDesignMode Then Return CByte(1)
-            Return AuditionTimeSlot_AuditionTimeSlotLK?.AllocatedSpaces
+            Return If(AuditionTimeSlot_AuditionTimeSlotLK?.AllocatedSpaces, 0)
         End Get
 
     End Property
