@@ -10,7 +10,7 @@ Partial Public Class AuditionApplicantViewModel
             Get
                 If Bootstrapper.IsDesignMode Then Return False
 
-                Return Booker_ContactLK?.Archive
+                Return If(Booker_ContactLK?.Archive, False)
             End Get
         End Property
 End Class
