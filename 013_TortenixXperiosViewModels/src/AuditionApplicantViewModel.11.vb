@@ -274,7 +274,7 @@ Partial Public Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return LeaveReason_LeaveReasonLK?.ApplyToGroupMemberships
+                Return If(LeaveReason_LeaveReasonLK?.ApplyToGroupMemberships, False)
             End If
         End Get
     End Property
@@ -313,7 +313,7 @@ Partial Public Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return LeaveReason_LeaveReasonLK?.ApplyToHires
+                Return If(LeaveReason_LeaveReasonLK?.ApplyToHires, False)
             End If
         End Get
     End Property
@@ -352,7 +352,7 @@ Partial Public Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return LeaveReason_LeaveReasonLK?.ApplyToEvents
+                Return If(LeaveReason_LeaveReasonLK?.ApplyToEvents, False)
             End If
         End Get
     End Property
@@ -391,7 +391,7 @@ Partial Public Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return LeaveReason_LeaveReasonLK?.ApplyToAuditions
+                Return If(LeaveReason_LeaveReasonLK?.ApplyToAuditions, False)
             End If
         End Get
     End Property
@@ -430,7 +430,7 @@ Partial Public Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return LeaveReason_LeaveReasonLK?.ApplyToExams
+                Return If(LeaveReason_LeaveReasonLK?.ApplyToExams, False)
             End If
         End Get
     End Property
@@ -469,7 +469,7 @@ Partial Public Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return LeaveReason_LeaveReasonLK?.ApplyToStudies
+                Return If(LeaveReason_LeaveReasonLK?.ApplyToStudies, False)
             End If
         End Get
     End Property
@@ -804,7 +804,7 @@ Partial Public Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return AdditionalInformationForm_TortenixFormLK?.AllowTeacherToView
+                Return If(AdditionalInformationForm_TortenixFormLK?.AllowTeacherToView, False)
             End If
         End Get
     End Property
@@ -879,7 +879,7 @@ Partial Public Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return PupilID_PupilLK?.PupilNo
+                Return If(PupilID_PupilLK?.PupilNo, 0)
             End If
         End Get
     End Property
