@@ -87,7 +87,7 @@ Partial Public Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then Return False
             ' The value comes straight from Debtor_DebtorLK, so it follows whatever record that
             ' lookup currently holds.
-            Return Debtor_DebtorLK?.Archive
+            Return If(Debtor_DebtorLK?.Archive, False)
         End Get
     End Property
 
