@@ -96,7 +96,7 @@ Public Partial Class AuditionApplicantViewModel
                 ' The design-mode sample is False for every consent flag.
                 Return False
             Else
-                Return PupilID_PupilLK?.ConsentGiven1
+                Return If(PupilID_PupilLK?.ConsentGiven1, False)
             End If
         End Get
 
@@ -138,7 +138,7 @@ Public Partial Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return PupilID_PupilLK?.ConsentGiven2
+                Return If(PupilID_PupilLK?.ConsentGiven2, False)
             End If
         End Get
 
@@ -176,7 +176,7 @@ Public Partial Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return PupilID_PupilLK?.ConsentGiven3
+                Return If(PupilID_PupilLK?.ConsentGiven3, False)
             End If
         End Get
 
@@ -214,7 +214,7 @@ Public Partial Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return PupilID_PupilLK?.ConsentGiven4
+                Return If(PupilID_PupilLK?.ConsentGiven4, False)
             End If
         End Get
 
@@ -252,7 +252,7 @@ Public Partial Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return PupilID_PupilLK?.ConsentGiven5
+                Return If(PupilID_PupilLK?.ConsentGiven5, False)
             End If
         End Get
 
@@ -290,7 +290,7 @@ Public Partial Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return PupilID_PupilLK?.ConsentGiven6
+                Return If(PupilID_PupilLK?.ConsentGiven6, False)
             End If
         End Get
 
@@ -795,7 +795,7 @@ Public Partial Class AuditionApplicantViewModel
                 ' check.
                 Return CSng("1")
             Else
-                Return Remission_RemissionLK?.RemissionValue
+                Return If(Remission_RemissionLK?.RemissionValue, 0F)
             End If
         End Get
 
@@ -856,7 +856,7 @@ Public Partial Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Remission_RemissionLK?.AvailableOnline
+                Return If(Remission_RemissionLK?.AvailableOnline, False)
             End If
         End Get
 
@@ -895,7 +895,7 @@ Public Partial Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Remission_RemissionLK?.AvailableForSchoolsPortal
+                Return If(Remission_RemissionLK?.AvailableForSchoolsPortal, False)
             End If
         End Get
 
@@ -933,7 +933,7 @@ Public Partial Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Remission_RemissionLK?.RequestEvidence
+                Return If(Remission_RemissionLK?.RequestEvidence, False)
             End If
         End Get
 
