@@ -20,9 +20,9 @@ Partial Public Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                  Return False
             Else
-                ' With no discount code loaded, ?. yields Nothing, which comes back as False. An
+                ' With no discount code loaded, ?. yields Nothing, which is replaced by False. An
                 ' unloaded code therefore reads the same as one that is not archived.
-                Return Me.DiscountCodeID_DiscountCodeLK?.Archive
+                Return If(Me.DiscountCodeID_DiscountCodeLK?.Archive, False)
             End If
         End Get
     End Property
