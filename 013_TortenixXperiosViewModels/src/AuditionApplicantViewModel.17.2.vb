@@ -131,7 +131,7 @@ Partial Public Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return InterestSource_InterestSourceLK?.Archive
+                Return If(InterestSource_InterestSourceLK?.Archive, False)
             End If
         End Get
     End Property
