@@ -412,7 +412,7 @@ Partial Public Class AuditionApplicantViewModel
                 ' date that passes the visibility check.
                 Return "01-Jan-2000" 'No Design mode value set in Table tblContact for field CreatedDate
             End If
-            Return Me.Booker_ContactLK?.CreatedDate
+            Return If(Me.Booker_ContactLK?.CreatedDate, Date.MinValue)
         End Get
     End Property
     Public ReadOnly Property Booker_CreatedDate_Formatted As String
@@ -546,7 +546,7 @@ Partial Public Class AuditionApplicantViewModel
                 ' design view.
                 Return 1 'No Design mode value set in Table tblContact for field ContactCategory
             End If
-            Return Me.Booker_ContactLK?.ContactCategory
+            Return If(Me.Booker_ContactLK?.ContactCategory, 0)
         End Get
     End Property
 
@@ -747,7 +747,7 @@ Partial Public Class AuditionApplicantViewModel
                 ' The design sample is 1, not 0, so it passes the nonzero visibility check.
                 Return 1 'No Design mode value set in Table tblContact for field Longitude
             End If
-            Return Me.Booker_ContactLK?.Longitude
+            Return If(Me.Booker_ContactLK?.Longitude, 0F)
         End Get
     End Property
     Public ReadOnly Property Booker_Longitude_Formatted As String
@@ -809,7 +809,7 @@ Partial Public Class AuditionApplicantViewModel
                 ' The sample is 1 rather than 0 so the latitude shows in design view.
                 Return 1 'No Design mode value set in Table tblContact for field Latitude
             End If
-            Return Me.Booker_ContactLK?.Latitude
+            Return If(Me.Booker_ContactLK?.Latitude, 0F)
         End Get
     End Property
     Public ReadOnly Property Booker_Latitude_Formatted As String
@@ -871,7 +871,7 @@ Partial Public Class AuditionApplicantViewModel
                 ' field.
                 Return False 'No Design mode value set in Table tblContact for field BlockAllCommunication
             End If
-            Return Me.Booker_ContactLK?.BlockAllCommunication
+            Return If(Me.Booker_ContactLK?.BlockAllCommunication, False)
         End Get
     End Property
 
