@@ -100,7 +100,7 @@ Partial Public Class AuditionApplicantViewModel
     Get
       ' Design mode returns a fixed False so the designer never reads the contact.
       If Bootstrapper.IsDesignMode Then Return False
-      Return Booker_ContactLK?.UserArchive
+      Return If(Booker_ContactLK?.UserArchive, False)
     End Get
   End Property
 
@@ -148,7 +148,7 @@ Partial Public Class AuditionApplicantViewModel
   Public ReadOnly Property Booker_DebtorArchive As Boolean
     Get
       If Bootstrapper.IsDesignMode Then Return False
-      Return Booker_ContactLK?.DebtorArchive
+      Return If(Booker_ContactLK?.DebtorArchive, False)
     End Get
   End Property
 
@@ -194,7 +194,7 @@ Partial Public Class AuditionApplicantViewModel
   Public ReadOnly Property Booker_SchoolArchive As Boolean
     Get
       If Bootstrapper.IsDesignMode Then Return False
-      Return Booker_ContactLK?.SchoolArchive
+      Return If(Booker_ContactLK?.SchoolArchive, False)
     End Get
   End Property
 
@@ -240,7 +240,7 @@ Partial Public Class AuditionApplicantViewModel
   Public ReadOnly Property Booker_CentreArchive As Boolean
     Get
       If Bootstrapper.IsDesignMode Then Return False
-      Return Booker_ContactLK?.CentreArchive
+      Return If(Booker_ContactLK?.CentreArchive, False)
     End Get
   End Property
 
@@ -286,7 +286,7 @@ Partial Public Class AuditionApplicantViewModel
   Public ReadOnly Property Booker_TeacherArchive As Boolean
     Get
       If Bootstrapper.IsDesignMode Then Return False
-      Return Booker_ContactLK?.TeacherArchive
+      Return If(Booker_ContactLK?.TeacherArchive, False)
     End Get
   End Property
 
@@ -332,7 +332,7 @@ Partial Public Class AuditionApplicantViewModel
   Public ReadOnly Property Booker_BookerArchive As Boolean
     Get
       If Bootstrapper.IsDesignMode Then Return False
-      Return Booker_ContactLK?.BookerArchive
+      Return If(Booker_ContactLK?.BookerArchive, False)
     End Get
   End Property
 
@@ -378,7 +378,7 @@ Partial Public Class AuditionApplicantViewModel
   Public ReadOnly Property Booker_PupilArchive As Boolean
     Get
       If Bootstrapper.IsDesignMode Then Return False
-      Return Booker_ContactLK?.PupilArchive
+      Return If(Booker_ContactLK?.PupilArchive, False)
     End Get
   End Property
 
@@ -424,7 +424,7 @@ Partial Public Class AuditionApplicantViewModel
   Public ReadOnly Property Booker_RepairerArchive As Boolean
     Get
       If Bootstrapper.IsDesignMode Then Return False
-      Return Booker_ContactLK?.RepairerArchive
+      Return If(Booker_ContactLK?.RepairerArchive, False)
     End Get
   End Property
 
@@ -470,7 +470,7 @@ Partial Public Class AuditionApplicantViewModel
   Public ReadOnly Property Booker_CustomerArchive As Boolean
     Get
       If Bootstrapper.IsDesignMode Then Return False
-      Return Booker_ContactLK?.CustomerArchive
+      Return If(Booker_ContactLK?.CustomerArchive, False)
     End Get
   End Property
 
@@ -572,7 +572,7 @@ Partial Public Class AuditionApplicantViewModel
     Get
       ' The non-zero placeholder is not treated as unset by the View-mode visibility check.
       If Bootstrapper.IsDesignMode Then Return 1
-      Return Booker_ContactLK?.CustomerNo
+      Return If(Booker_ContactLK?.CustomerNo, 0)
     End Get
   End Property
 
