@@ -46,7 +46,7 @@ Partial Public Class AuditionApplicantViewModel
             If (Bootstrapper.IsDesignMode = True) Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
-            Return Audition_AuditionLK?.LedgerCode
+            Return If(Audition_AuditionLK?.LedgerCode, Guid.Empty)
         End Get
     End Property
     ''' <summary>
@@ -204,7 +204,7 @@ Partial Public Class AuditionApplicantViewModel
             If (Bootstrapper.IsDesignMode = True) Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
-            Return Audition_AuditionLK?.VATCode
+            Return If(Audition_AuditionLK?.VATCode, Guid.Empty)
         End Get
     End Property
     Public ReadOnly Property Audition_VATCode_Label As String
@@ -290,7 +290,7 @@ Partial Public Class AuditionApplicantViewModel
             If (Bootstrapper.IsDesignMode = True) Then
                 Return 0
             End If
-            Return Audition_AuditionLK?.EvidenceRequired
+            Return If(Audition_AuditionLK?.EvidenceRequired, 0)
         End Get
     End Property
     Public ReadOnly Property Audition_EvidenceRequired_Formatted As String
@@ -435,7 +435,7 @@ Partial Public Class AuditionApplicantViewModel
             If (Bootstrapper.IsDesignMode = True) Then
                 Return False
             End If
-            Return Audition_AuditionLK?.RequestExperience
+            Return If(Audition_AuditionLK?.RequestExperience, False)
         End Get
     End Property
     Public ReadOnly Property Audition_RequestExperience_Label As String
@@ -476,7 +476,7 @@ Partial Public Class AuditionApplicantViewModel
             If (Bootstrapper.IsDesignMode = True) Then
                 Return False
             End If
-            Return Audition_AuditionLK?.RequestReason
+            Return If(Audition_AuditionLK?.RequestReason, False)
         End Get
     End Property
     Public ReadOnly Property Audition_RequestReason_Label As String
@@ -519,7 +519,7 @@ Partial Public Class AuditionApplicantViewModel
                 ' it is returned.
                 Return "01-Jan-2000"
             End If
-            Return Audition_AuditionLK?.OpenDate
+            Return If(Audition_AuditionLK?.OpenDate, Date.MinValue)
         End Get
     End Property
     Public ReadOnly Property Audition_OpenDate_Formatted As String
@@ -575,7 +575,7 @@ Partial Public Class AuditionApplicantViewModel
             If (Bootstrapper.IsDesignMode = True) Then
                 Return "01-Jan-2000"
             End If
-            Return Audition_AuditionLK?.CloseDate
+            Return If(Audition_AuditionLK?.CloseDate, Date.MinValue)
         End Get
     End Property
     Public ReadOnly Property Audition_CloseDate_Formatted As String
@@ -729,7 +729,7 @@ Partial Public Class AuditionApplicantViewModel
             If (Bootstrapper.IsDesignMode = True) Then
                 Return False
             End If
-            Return Audition_AuditionLK?.ImageExists
+            Return If(Audition_AuditionLK?.ImageExists, False)
         End Get
     End Property
     Public ReadOnly Property Audition_ImageExists_Label As String
