@@ -129,7 +129,7 @@ Partial Public Class AuditionApplicantViewModel
         Return False
       Else
         ' False when the lookup is missing, so an unloaded audition reads as not archived.
-        Return Audition_AuditionLK?.Archive
+        Return If(Audition_AuditionLK?.Archive, False)
       End If
     End Get
   End Property
