@@ -54,7 +54,7 @@ Public Partial Class AuditionApplicantViewModel
                     ' Visibility in insert mode depends on whether a form is set, and the lookup
                     ' property follows the key, so both are refreshed together with the value.
                     RaisePropertyChanged("AdditionalInformationForm_Visible")
-                    RaisePropertyChanged("AdditionalInformationForm_AdditionalInformationFormLK")
+                    RaisePropertyChanged("AdditionalInformationForm_TortenixFormLK")
                 End If
 
                 ' This and the steps after it run whether or not ChangePropertyValue reported a
@@ -453,7 +453,7 @@ Public Partial Class AuditionApplicantViewModel
         Get
             If BootStrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             If ItemModel IsNot Nothing Then
-                Return ItemModel.Audition
+                Return ItemModel.Audition.GetValueOrDefault()
             ElseIf LKAuditionApplicantViewModel IsNot Nothing Then
                 Return LKAuditionApplicantViewModel.GetValue(Of Guid)("Audition")
             Else
@@ -465,7 +465,7 @@ Public Partial Class AuditionApplicantViewModel
         Set(value As Guid)
             If ItemModel IsNot Nothing Then
 
-                Dim oldValue As Guid = ItemModel.Audition
+                Dim oldValue As Guid = ItemModel.Audition.GetValueOrDefault()
                 If ChangePropertyValue(ItemModel.Audition, value, "Audition") Then
                     RaisePropertyChanged("Audition")
                     RaisePropertyChanged("Audition_AuditionLK")
