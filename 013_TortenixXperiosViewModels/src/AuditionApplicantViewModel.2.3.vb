@@ -46,12 +46,12 @@ Partial Public Class AuditionApplicantViewModel
 			If Me.ItemModel IsNot Nothing Then
 				Dim oldValue = Me.ItemModel.Booker
 				' The extra names raised here refresh bindings to Booker_Visible and
-				' Booker_BookerLK. They are raised only when the value actually changed, and
+				' Booker_ContactLK. They are raised only when the value actually changed, and
 				' each string must match its property name exactly.
 				If ChangePropertyValue(Me.ItemModel.Booker, value, "Booker") Then
 					Me.RaisePropertyChanged("Booker")
 					Me.RaisePropertyChanged("Booker_Visible")
-					Me.RaisePropertyChanged("Booker_BookerLK")
+					Me.RaisePropertyChanged("Booker_ContactLK")
 				End If
 				' This runs even when ChangePropertyValue reports no change. Assigning the
 				' current value still marks the item, this view model and, when attached, the
