@@ -221,10 +221,10 @@ Partial Public Class AuditionApplicantViewModel
             'Set the property and update the underlying model
             If ChangePropertyValue(ItemModel.PupilID, value, "PupilID") Then
                 RaisePropertyChanged("PupilID")
-                ' Both the visibility and the PupilIDLK lookup depend on the ID, so they are
+                ' Both the visibility and the PupilLK lookup depend on the ID, so they are
                 ' refreshed with it.
                 RaisePropertyChanged("PupilID_Visible")
-                RaisePropertyChanged("PupilID_PupilIDLK")
+                RaisePropertyChanged("PupilID_PupilLK")
             End If
             ItemModel.MarkAsModified()
             If Attached Then
