@@ -252,7 +252,7 @@ Partial Public Class AuditionApplicantViewModel
                 If ChangePropertyValue(Of Guid?)(ItemModel.InvoiceTransID, value, "InvoiceTransID") Then
                     RaisePropertyChanged("InvoiceTransID")
                     RaisePropertyChanged("InvoiceTransID_Visible")
-                    RaisePropertyChanged("InvoiceTransID_InvoiceTransIDLK")
+                    RaisePropertyChanged("InvoiceTransID_DLInvoiceLK")
                 End If
                 ItemModel.MarkAsModified()
                 If Attached Then
