@@ -476,8 +476,6 @@ Partial Public Class ApplicationLineViewModel
 
             If value = False Then
                 Remission = Nothing
-            Else
-                Remission = Nothing
             End If
 
             RaisePropertyChanged(NameOf(Remission_IsChecked))
@@ -688,8 +686,6 @@ Partial Public Class ApplicationLineViewModel
             Dim oldFlag As Boolean = RemissionEvidence.HasValue
 
             If value = False Then
-                RemissionEvidence = Nothing
-            Else
                 RemissionEvidence = Nothing
             End If
 
