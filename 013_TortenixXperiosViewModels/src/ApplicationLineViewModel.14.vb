@@ -357,9 +357,7 @@ Partial Public Class ApplicationLineViewModel
     Set(value As Boolean)
 
       Dim low As Boolean = Subsidy.HasValue
-      If value = True Then
-        Subsidy = Nothing
-      Else
+      If value = False Then
         Subsidy = Nothing
       End If
       Me.RaisePropertyChanged("Subsidy_IsChecked")
