@@ -348,8 +348,6 @@ Partial Public Class ApplicationLineViewModel
             Dim OldValue As Boolean = VenueContactID.HasValue
             If Not value Then
                 VenueContactID = Nothing
-            Else
-                VenueContactID = Nothing
             End If
             RaisePropertyChanged(NameOf(VenueContactID_IsChecked))
             RaisePropertyChanged(NameOf(VenueContactID_Visible))
