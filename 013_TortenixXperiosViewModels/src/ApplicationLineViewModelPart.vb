@@ -142,11 +142,8 @@ Partial Public Class ApplicationLineViewModel
         End Get
         Set(value As Boolean)
             Dim originalValue = SchoolID.HasValue
-            ' Both branches assign Nothing to SchoolID, so this setter clears the value
-            ' whether the box is ticked or unticked.
+            ' Unticking assigns Nothing to SchoolID; ticking keeps the value it holds.
             If value = False Then
-                SchoolID = Nothing
-            Else
                 SchoolID = Nothing
             End If
             RaisePropertyChanged("SchoolID_IsChecked")
