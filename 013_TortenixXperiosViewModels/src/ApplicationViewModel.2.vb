@@ -92,8 +92,6 @@ Partial Public Class ApplicationViewModel
             Dim oldValue As Boolean = Debtor.HasValue
             If value = False Then
                 Debtor = Nothing
-            Else
-                Debtor = Nothing
             End If
             ' The view re-reads the check box and the visibility after the assignment, because
             ' both are derived from Debtor.HasValue.
