@@ -106,7 +106,7 @@ Partial Public Class ApplicationLineViewModelCollection
         Next
 
         'Accept changes
-        For Each iItemVM In Me.VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted()).ToList
+        For Each iItemVM In Me.VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted() AndAlso iList.Contains(x.ItemModel)).ToList
             iItemVM.ItemModel.AcceptAllChanges()
             If iItemVM.ItemModel.ObjectState = ObjectStateEnum.Deleted Then Me.VmList.Remove(iItemVM)
         Next
