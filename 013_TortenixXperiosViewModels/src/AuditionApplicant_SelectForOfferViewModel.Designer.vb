@@ -569,8 +569,6 @@ Public Class AuditionApplicant_SelectForOfferViewModel
             Dim PreviousValue = Me.Debtor.HasValue
             If value = False Then
                 Me.Debtor = Nothing
-            Else
-                Me.Debtor = Nothing
             End If
             Me.RaisePropertyChanged("Debtor_IsChecked")
             Me.RaisePropertyChanged("Debtor_Visible")
@@ -858,8 +856,6 @@ Public Class AuditionApplicant_SelectForOfferViewModel
         Set(ByVal value As Boolean)
             Dim PreviousValue = Me.DiscountCodeID.HasValue
             If value = False Then
-                Me.DiscountCodeID = Nothing
-            Else
                 Me.DiscountCodeID = Nothing
             End If
             Me.RaisePropertyChanged("DiscountCodeID_IsChecked")
