@@ -3417,11 +3417,11 @@ Partial Public Class EventEvidenceViewModel
     ''' <summary>
     ''' MediaType is tested first and LinkURL last, and the first match wins. The prefix tests
     ''' ignore case, so "IMAGE/PNG" is an image. The Contains tests for Word and spreadsheet types
-    ''' are case-sensitive. MediaType must not be Nothing here, because Length and ToLower are
-    ''' called on it before any other check.
+    ''' are case-sensitive. A MediaType of Nothing is read as "", so only the link test can match.
     ''' </summary>
     Public ReadOnly Property MediaTypeNo As MediaTypeNoEnum
         Get
+            Dim MediaType As String = If(Me.MediaType, "")
             ' Length is checked before Substring, so a value shorter than the prefix, such as
             ' "tex", falls through instead of throwing ArgumentOutOfRangeException.
             If MediaType.Length >= 5 AndAlso MediaType.Substring(0, 5).ToLower = "image" Then
