@@ -848,7 +848,8 @@ Partial Public Class RemissionEvidenceViewModel
     ''' </summary>
     Public ReadOnly Property MediaTypeNo As MediaTypeNoEnum
         Get
-            ' MediaType must not be Nothing, because .Length is read before any other test.
+            ' A MediaType of Nothing is read as "", so only the link test can match.
+            Dim MediaType As String = If(Me.MediaType, "")
             ' The tests run in order and the first match wins. The prefix tests compare
             ' lowercased text, so "Image/PNG" still counts as Image. The Length guards stop
             ' Substring from throwing on short values such as "img".
