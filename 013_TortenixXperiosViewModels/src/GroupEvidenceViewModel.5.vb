@@ -526,7 +526,9 @@ Get
 ' Branch order decides the type: MIME prefixes are tested before the Word and
 ' Spreadsheet substrings, and a link is tested last, so an evidence item with both
 ' a link and a recognised media type takes the media type. The prefix tests ignore
-' case but the Contains tests do not.
+' case but the Contains tests do not. A MediaType of Nothing is read as "", so only
+' the link test can match.
+Dim MediaType As String = If(Me.MediaType, "")
 If MediaType.Length >= 5 AndAlso MediaType.Substring(0, 5).ToLower() = "image" Then
 	Return MediaTypeNoEnum.Image
 ElseIf MediaType.Length >= 5 AndAlso MediaType.Substring(0, 5).ToLower() = "audio" Then
