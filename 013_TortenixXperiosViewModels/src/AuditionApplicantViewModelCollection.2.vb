@@ -20,9 +20,9 @@ Partial Public Class AuditionApplicantViewModelCollection
                 Return LKRT.ToServerReplyContext
             End If
 
-            ' This method makes no duplicate check, so calling it with ClearList False adds every
-            ' returned model again.
+            ' With ClearList False, an applicant already held (same key) is skipped.
             For Each Model In LKRT.ModelList
+                If Not ClearList AndAlso Me.VmList.Any(Function(m) DirectCast(m, AuditionApplicantViewModel).AuditionApplicant = Model.AuditionApplicant) Then Continue For
                 Await (New AuditionApplicantViewModel(Me, True, Nothing, New LKAuditionApplicantViewModel With {.LKAuditionApplicantModel = Model}, False)).InitialiseDataloadAsync
             Next
         End Using
@@ -46,10 +46,8 @@ Partial Public Class AuditionApplicantViewModelCollection
             End If
 
             For Each Model In LKRT.ModelList
-                ' Is compares object identity, so with ClearList False a model is skipped only
-                ' when that same instance is already held. An equal model from a fresh lookup is
-                ' added again.
-                If ClearList OrElse Me.VmList.Any(Function(m) TryCast(m, AuditionApplicantViewModel)?.LKAuditionApplicantViewModel?.LKAuditionApplicantModel Is Model) = False Then
+                ' With ClearList False, an applicant already held (same key) is skipped.
+                If ClearList OrElse Me.VmList.Any(Function(m) DirectCast(m, AuditionApplicantViewModel).AuditionApplicant = Model.AuditionApplicant) = False Then
                     Await (New AuditionApplicantViewModel(Me, True, Nothing, New LKAuditionApplicantViewModel With {.LKAuditionApplicantModel = Model}, False)).InitialiseDataloadAsync
                 End If
             Next
@@ -70,7 +68,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             End If
 
             For Each Model In LKRT.ModelList
-                If ClearList OrElse Me.VmList.Any(Function(m) TryCast(m, AuditionApplicantViewModel)?.LKAuditionApplicantViewModel?.LKAuditionApplicantModel Is Model) = False Then
+                If ClearList OrElse Me.VmList.Any(Function(m) DirectCast(m, AuditionApplicantViewModel).AuditionApplicant = Model.AuditionApplicant) = False Then
                     Await (New AuditionApplicantViewModel(Me, True, Nothing, New LKAuditionApplicantViewModel With {.LKAuditionApplicantModel = Model}, False)).InitialiseDataloadAsync
                 End If
             Next
@@ -90,7 +88,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             End If
 
             For Each Model In LKRT.ModelList
-                If ClearList OrElse Me.VmList.Any(Function(m) TryCast(m, AuditionApplicantViewModel)?.LKAuditionApplicantViewModel?.LKAuditionApplicantModel Is Model) = False Then
+                If ClearList OrElse Me.VmList.Any(Function(m) DirectCast(m, AuditionApplicantViewModel).AuditionApplicant = Model.AuditionApplicant) = False Then
                     Await (New AuditionApplicantViewModel(Me, True, Nothing, New LKAuditionApplicantViewModel With {.LKAuditionApplicantModel = Model}, False)).InitialiseDataloadAsync
                 End If
             Next
