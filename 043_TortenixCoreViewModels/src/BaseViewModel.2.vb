@@ -46,7 +46,7 @@ Partial Public Class BaseViewModel
                 If LogErrorAction IsNot Nothing Then LogErrorAction(ErrorContext)
             End If
         Else
-            Bootstrapper.PlatformHelper.DisplayErrorMessage(Title, ErrorContext.Message, True)
+            Bootstrapper.PlatformHelper.DisplayErrorMessage(Title, ErrorContext.Message, SetOwner)
         End If
     End Sub
 
