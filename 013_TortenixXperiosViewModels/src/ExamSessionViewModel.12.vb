@@ -115,7 +115,7 @@ Partial Public Class ExamSessionViewModel
           ' Minutes 58 and 59 would round up to 60, so they roll over to the start of the next
           ' hour. For example, 10:58 becomes 11:00.
           If tslDatetime.Minute > 57 Then
-            tslDatetime = New Date(tslDatetime.Year, tslShd.SlotTime.Month, tslDatetime.Day, tslDatetime.Hour + 1, 0, 0)
+            tslDatetime = New Date(tslDatetime.Year, tslShd.SlotTime.Month, tslDatetime.Day, tslDatetime.Hour, 0, 0).AddHours(1)
           Else
             MinuteSlot = tslDatetime.Minute Mod 5
             If MinuteSlot > 2 Then
