@@ -28,13 +28,13 @@ Public Class BaseFormula
             Return m_FormulaValueType
         End Get
         Set(ByVal value As FormulaValueTypeEnum)
-            ' Picking True or False also sets the default to match; picking Formula leaves the
+            ' For a Boolean default, picking True or False also sets the default to match; picking Formula leaves the
             ' default as it was.
             If ChangePropertyValue(Of FormulaValueTypeEnum)(m_FormulaValueType, value, "") Then
                 RaisePropertyChanged("FormulaValueType")
-                If value = FormulaValueTypeEnum.False Then
+                If TypeOf m_DefaultValue Is Boolean AndAlso value = FormulaValueTypeEnum.False Then
                     Me.DefaultValue = False
-                ElseIf value = FormulaValueTypeEnum.True Then
+                ElseIf TypeOf m_DefaultValue Is Boolean AndAlso value = FormulaValueTypeEnum.True Then
                     Me.DefaultValue = True
                 End If
                 ' The owning element is notified under this formula's property name so bindings to
