@@ -106,7 +106,7 @@ Public Class BookerViewModel
             ' (Nothing treated as empty), then "Adding New Record" for an added record only.
             If ReturnValue = "" Then
                 If LKViewModel Is Nothing Then
-                    ReturnValue = If(ContactViewModel.ContactName Is Nothing, "", ContactViewModel.ContactName)
+                    ReturnValue = If(ContactViewModel Is Nothing OrElse ContactViewModel.ContactName Is Nothing, "", ContactViewModel.ContactName)
                     If ReturnValue = "" Then
                         If ItemModel IsNot Nothing AndAlso ItemModel.IsAdded Then
                             ReturnValue = "Adding New Record"
@@ -278,7 +278,7 @@ Public Class BookerViewModel
                 ServerReply = Await BeforeUpdateUserCodeAsync()
                 ' UpdateStages rises before the server call and UpdateProgress after it.
                 UpdateStages += 1
-                ServerReply = Await proxy.UpdateBookerModelAsync(ItemModel)
+                If ServerReply.Success Then ServerReply = Await proxy.UpdateBookerModelAsync(ItemModel)
                 UpdateProgress += 1
                 If ServerReply.Success Then
                     '#######################################
