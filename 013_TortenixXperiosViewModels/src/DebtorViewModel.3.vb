@@ -512,12 +512,11 @@ Partial Public Class DebtorViewModel
             Dim tmpStr As String = GetDisplayName()
             If tmpStr = "" Then
                 If LKViewModel Is Nothing Then
-                    ' Needs ContactViewModel whenever no lookup view model is attached. The
+                    ' Reads ContactViewModel whenever no lookup view model is attached. The
                     ' constructor only creates it when IncludeContact is True and the
-                    ' parameterless constructor never does, so otherwise it has to be assigned
-                    ' through the property first. Only a missing ContactName is turned into an
-                    ' empty string.
-                    tmpStr = If(ContactViewModel.ContactName Is Nothing, "", ContactViewModel.ContactName)
+                    ' parameterless constructor never does; a missing ContactViewModel or
+                    ' ContactName is turned into an empty string.
+                    tmpStr = If(ContactViewModel Is Nothing OrElse ContactViewModel.ContactName Is Nothing, "", ContactViewModel.ContactName)
                     ' Only a newly added item gets this placeholder; an existing item with no
                     ' contact name shows an empty name.
                     If tmpStr = "" AndAlso ItemModel IsNot Nothing AndAlso ItemModel.IsAdded() Then
