@@ -217,7 +217,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             End If
-            Return ServiceType_ServiceTypeLK?.OfferDiscountCodes
+            Return If(ServiceType_ServiceTypeLK?.OfferDiscountCodes, False)
         End Get
     End Property
     Public ReadOnly Property ServiceType_OfferDiscountCodes_Label As String
@@ -258,7 +258,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
-            Return ServiceType_ServiceTypeLK?.DaysOffersOpen
+            Return If(ServiceType_ServiceTypeLK?.DaysOffersOpen, 0)
         End Get
     End Property
     Public ReadOnly Property ServiceType_DaysOffersOpen_Label As String
@@ -349,7 +349,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
-            Return ServiceType_ServiceTypeLK?.OfferNotificationFrequency
+            Return If(ServiceType_ServiceTypeLK?.OfferNotificationFrequency, 0)
         End Get
     End Property
     Public ReadOnly Property ServiceType_OfferNotificationFrequency_Label As String
@@ -390,7 +390,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
-            Return ServiceType_ServiceTypeLK?.DaysInvitesOpen
+            Return If(ServiceType_ServiceTypeLK?.DaysInvitesOpen, 0)
         End Get
     End Property
     Public ReadOnly Property ServiceType_DaysInvitesOpen_Label As String
@@ -479,7 +479,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
-            Return ServiceType_ServiceTypeLK?.InviteNotificationFrequency
+            Return If(ServiceType_ServiceTypeLK?.InviteNotificationFrequency, 0)
         End Get
     End Property
     Public ReadOnly Property ServiceType_InviteNotificationFrequency_Label As String
@@ -918,7 +918,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             End If
-            Return ServiceType_ServiceTypeLK?.ShowInCatalog
+            Return If(ServiceType_ServiceTypeLK?.ShowInCatalog, False)
         End Get
     End Property
     Public ReadOnly Property ServiceType_ShowInCatalog_Label As String
