@@ -42,7 +42,7 @@ Partial Public Class BookingLineViewModel
                 ' The null-conditional skips the member read when ServiceType_ServiceTypeLK is
                 ' Nothing. Every ServiceType_ value in this region comes from that same lookup
                 ' object.
-                Return Me.ServiceType_ServiceTypeLK?.RequestAdditionalContactsIfAdult
+                Return If(Me.ServiceType_ServiceTypeLK?.RequestAdditionalContactsIfAdult, False)
             End If
         End Get
     End Property
@@ -201,7 +201,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1.0
             Else
-                Return Me.ServiceType_ServiceTypeLK?.MultiActivityDiscountValue
+                Return If(Me.ServiceType_ServiceTypeLK?.MultiActivityDiscountValue, 0)
             End If
         End Get
     End Property
@@ -257,7 +257,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1.0
             Else
-                Return Me.ServiceType_ServiceTypeLK?.MultiActivityAdultDiscount
+                Return If(Me.ServiceType_ServiceTypeLK?.MultiActivityAdultDiscount, 0)
             End If
         End Get
     End Property
@@ -312,7 +312,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.ServiceType_ServiceTypeLK?.MultiActivityDiscountMaxNo
+                Return If(Me.ServiceType_ServiceTypeLK?.MultiActivityDiscountMaxNo, 0)
             End If
         End Get
     End Property
@@ -357,7 +357,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.SendWithdrawalEmail
+                Return If(Me.ServiceType_ServiceTypeLK?.SendWithdrawalEmail, False)
             End If
         End Get
     End Property
@@ -394,7 +394,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.SendTransferEmail
+                Return If(Me.ServiceType_ServiceTypeLK?.SendTransferEmail, False)
             End If
         End Get
     End Property
@@ -429,7 +429,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.SendNextLessonEmail
+                Return If(Me.ServiceType_ServiceTypeLK?.SendNextLessonEmail, False)
             End If
         End Get
     End Property
@@ -464,7 +464,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.SendWithdrawalAndTransferToTeacherEmail
+                Return If(Me.ServiceType_ServiceTypeLK?.SendWithdrawalAndTransferToTeacherEmail, False)
             End If
         End Get
     End Property
@@ -499,7 +499,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.SendResourceAssignedEmail
+                Return If(Me.ServiceType_ServiceTypeLK?.SendResourceAssignedEmail, False)
             End If
         End Get
     End Property
@@ -765,7 +765,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.DirectPurchase
+                Return If(Me.ServiceType_ServiceTypeLK?.DirectPurchase, False)
             End If
         End Get
     End Property
@@ -800,7 +800,7 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.UseOfferProcess
+                Return If(Me.ServiceType_ServiceTypeLK?.UseOfferProcess, False)
             End If
         End Get
     End Property
