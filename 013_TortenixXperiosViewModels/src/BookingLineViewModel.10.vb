@@ -77,8 +77,6 @@ Partial Public Class BookingLineViewModel
             Dim OldValue As Boolean = PaymentScheduleLine8.HasValue
             If value = False Then
                 PaymentScheduleLine8 = Nothing
-            Else
-                PaymentScheduleLine8 = Nothing
             End If
             ' The check box and visibility bindings are refreshed after the assignment, because
             ' both read the id that was just written.
@@ -177,8 +175,6 @@ Partial Public Class BookingLineViewModel
         Set(ByVal value As Boolean)
             Dim OldValue As Boolean = PaymentScheduleLine9.HasValue
             If value = False Then
-                PaymentScheduleLine9 = Nothing
-            Else
                 PaymentScheduleLine9 = Nothing
             End If
             RaisePropertyChanged("PaymentScheduleLine9_IsChecked")
@@ -609,8 +605,6 @@ Partial Public Class BookingLineViewModel
             Dim OldValue As Boolean = Remission.HasValue
             If value = False Then
                 Remission = Nothing
-            Else
-                Remission = Nothing
             End If
             RaisePropertyChanged("Remission_IsChecked")
             RaisePropertyChanged("Remission_Visible")
@@ -794,8 +788,6 @@ Partial Public Class BookingLineViewModel
         Set(ByVal value As Boolean)
             Dim OldValue As Boolean = RemissionEvidence.HasValue
             If value = False Then
-                RemissionEvidence = Nothing
-            Else
                 RemissionEvidence = Nothing
             End If
             RaisePropertyChanged("RemissionEvidence_IsChecked")
