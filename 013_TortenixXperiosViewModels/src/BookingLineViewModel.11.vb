@@ -954,8 +954,6 @@ Partial Public Class BookingLineViewModel
             Dim oldValue As Boolean = Subsidy.HasValue
             If Not value Then
                 Subsidy = Nothing
-            Else
-                Subsidy = Nothing
             End If
             RaisePropertyChanged("Subsidy_IsChecked")
             RaisePropertyChanged("Subsidy_Visible")
