@@ -834,14 +834,11 @@ Partial Public Class BookingLineViewModel
             Return VenueContactID.HasValue
         End Get
         Set(value As Boolean)
-            ' Checking and unchecking both leave VenueContactID as Nothing, so the box shows
-            ' unchecked again once the change event below makes the UI re-read HasValue.
+            ' Unchecking clears VenueContactID; checking keeps it as it is, so with no venue the
+            ' box shows unchecked again once the change event below makes the UI re-read HasValue.
             Dim sVal As Guid? = VenueContactID
             Dim CurrentValue As Boolean = sVal.HasValue
             If (Not value) Then
-                sVal = Nothing
-                VenueContactID = sVal
-            Else
                 sVal = Nothing
                 VenueContactID = sVal
             End If
