@@ -364,8 +364,6 @@ Partial Public Class BookingLineViewModel
             Dim OldValue = Me.DiscountCodeID.HasValue
             If value = False Then
                 Me.DiscountCodeID = Nothing
-            Else
-                Me.DiscountCodeID = Nothing
             End If
             Me.RaisePropertyChanged("DiscountCodeID_IsChecked")
             Me.RaisePropertyChanged("DiscountCodeID_Visible")
