@@ -199,8 +199,6 @@ Partial Public Class BookingLineViewModel
             Dim before As Boolean = Me.ExamSessionGrade.HasValue
             If value = False Then
                 Me.ExamSessionGrade = Nothing
-            Else
-                Me.ExamSessionGrade = Nothing
             End If
             Me.RaisePropertyChanged("ExamSessionGrade_IsChecked")
             Me.RaisePropertyChanged("ExamSessionGrade_Visible")
@@ -968,8 +966,6 @@ Partial Public Class BookingLineViewModel
             ' change.
             Dim before As Boolean = Me.LedgerCode.HasValue
             If value = False Then
-                Me.LedgerCode = Nothing
-            Else
                 Me.LedgerCode = Nothing
             End If
             Me.RaisePropertyChanged("LedgerCode_IsChecked")
