@@ -628,9 +628,7 @@ Partial Public Class BookingLineViewModel
         End Get
         Set(value As Boolean)
             Dim OrgValue As Boolean = PaymentSchedule.HasValue
-            If value Then
-                PaymentSchedule = Nothing
-            Else
+            If Not value Then
                 PaymentSchedule = Nothing
             End If
             RaisePropertyChanged("PaymentSchedule_IsChecked")
@@ -718,9 +716,7 @@ Partial Public Class BookingLineViewModel
         End Get
         Set(value As Boolean)
             Dim OrgValue As Boolean = PaymentScheduleLine1.HasValue
-            If value Then
-                PaymentScheduleLine1 = Nothing
-            Else
+            If Not value Then
                 PaymentScheduleLine1 = Nothing
             End If
             RaisePropertyChanged("PaymentScheduleLine1_IsChecked")
@@ -808,9 +804,7 @@ Partial Public Class BookingLineViewModel
         End Get
         Set(value As Boolean)
             Dim OrgValue As Boolean = PaymentScheduleLine10.HasValue
-            If value Then
-                PaymentScheduleLine10 = Nothing
-            Else
+            If Not value Then
                 PaymentScheduleLine10 = Nothing
             End If
             RaisePropertyChanged("PaymentScheduleLine10_IsChecked")
