@@ -424,8 +424,6 @@ Partial Public Class BookingLineViewModel
 
 			If value = False Then
 				ActivityID = Nothing
-			Else
-				ActivityID = Nothing
 			End If
 
 			Me.RaisePropertyChanged("ActivityID_IsChecked")
