@@ -139,7 +139,7 @@ Partial Public Class BookingPupilViewModel
             ' The design-mode placeholder of 0 makes the field-level visibility test hide the
             ' category in design mode unless the user sets Show.
             If Bootstrapper.IsDesignMode Then Return 0
-            Return Contact1ID_ContactLK?.ContactCategory
+            Return If(Contact1ID_ContactLK?.ContactCategory, 0)
         End Get
     End Property
 
@@ -574,7 +574,7 @@ Partial Public Class BookingPupilViewModel
             ' The placeholder is 1 rather than 0, so the design-mode visibility test, which
             ' hides 0, keeps the longitude shown.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Contact1ID_ContactLK?.Longitude
+            Return If(Contact1ID_ContactLK?.Longitude, 0.0F)
         End Get
     End Property
 
@@ -636,7 +636,7 @@ Partial Public Class BookingPupilViewModel
             ' The placeholder is 1 rather than 0, so the design-mode zero test keeps the
             ' latitude shown.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Contact1ID_ContactLK?.Latitude
+            Return If(Contact1ID_ContactLK?.Latitude, 0.0F)
         End Get
     End Property
 
@@ -696,7 +696,7 @@ Partial Public Class BookingPupilViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return False
             ' Design mode returns False instead of reading the linked contact.
-            Return Contact1ID_ContactLK?.BlockAllCommunication
+            Return If(Contact1ID_ContactLK?.BlockAllCommunication, False)
         End Get
     End Property
 
@@ -891,7 +891,7 @@ Partial Public Class BookingPupilViewModel
         Get
             ' Design mode returns False instead of reading the linked contact.
             If Bootstrapper.IsDesignMode Then Return False
-            Return Contact1ID_ContactLK?.UserArchive
+            Return If(Contact1ID_ContactLK?.UserArchive, False)
         End Get
     End Property
 
@@ -936,7 +936,7 @@ Partial Public Class BookingPupilViewModel
         Get
             ' Design mode returns False instead of reading the linked contact.
             If Bootstrapper.IsDesignMode Then Return False
-            Return Contact1ID_ContactLK?.DebtorArchive
+            Return If(Contact1ID_ContactLK?.DebtorArchive, False)
         End Get
     End Property
 
@@ -981,7 +981,7 @@ Partial Public Class BookingPupilViewModel
         Get
             ' Design mode returns False instead of reading the linked contact.
             If Bootstrapper.IsDesignMode Then Return False
-            Return Contact1ID_ContactLK?.SchoolArchive
+            Return If(Contact1ID_ContactLK?.SchoolArchive, False)
         End Get
     End Property
 #End Region
