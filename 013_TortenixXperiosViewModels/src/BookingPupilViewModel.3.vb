@@ -342,9 +342,7 @@ Partial Public Class BookingPupilViewModel
         End Get
         Set(ByVal Value As Boolean)
             Dim oldvalue As Boolean = Me.Disability1.HasValue
-            If Value = True Then
-                Me.Disability1 = Nothing
-            Else
+            If Value = False Then
                 Me.Disability1 = Nothing
             End If
             Me.RaisePropertyChanged("Disability1_IsChecked")
@@ -432,9 +430,7 @@ Partial Public Class BookingPupilViewModel
         End Get
         Set(ByVal Value As Boolean)
             Dim oldvalue As Boolean = Me.Disability2.HasValue
-            If Value = True Then
-                Me.Disability2 = Nothing
-            Else
+            If Value = False Then
                 Me.Disability2 = Nothing
             End If
             Me.RaisePropertyChanged("Disability2_IsChecked")
@@ -520,9 +516,7 @@ Partial Public Class BookingPupilViewModel
         End Get
         Set(ByVal Value As Boolean)
             Dim oldvalue As Boolean = Me.Disability3.HasValue
-            If Value = True Then
-                Me.Disability3 = Nothing
-            Else
+            If Value = False Then
                 Me.Disability3 = Nothing
             End If
             Me.RaisePropertyChanged("Disability3_IsChecked")
@@ -608,9 +602,7 @@ Partial Public Class BookingPupilViewModel
         End Get
         Set(ByVal Value As Boolean)
             Dim oldvalue As Boolean = Me.Disability4.HasValue
-            If Value = True Then
-                Me.Disability4 = Nothing
-            Else
+            If Value = False Then
                 Me.Disability4 = Nothing
             End If
             Me.RaisePropertyChanged("Disability4_IsChecked")
@@ -696,9 +688,7 @@ Partial Public Class BookingPupilViewModel
         End Get
         Set(ByVal Value As Boolean)
             Dim oldvalue As Boolean = Me.Disability5.HasValue
-            If Value = True Then
-                Me.Disability5 = Nothing
-            Else
+            If Value = False Then
                 Me.Disability5 = Nothing
             End If
             Me.RaisePropertyChanged("Disability5_IsChecked")
@@ -784,9 +774,7 @@ Partial Public Class BookingPupilViewModel
         End Get
         Set(ByVal Value As Boolean)
             Dim oldvalue As Boolean = Me.Disability6.HasValue
-            If Value = True Then
-                Me.Disability6 = Nothing
-            Else
+            If Value = False Then
                 Me.Disability6 = Nothing
             End If
             Me.RaisePropertyChanged("Disability6_IsChecked")
