@@ -19,8 +19,6 @@ Partial Public Class BookingPupilViewModel
             Dim oldValue = Not (Me.Disability7 Is Nothing)
             If (value = False) Then
                 Disability7 = Nothing
-            Else
-                Disability7 = Nothing
             End If
             ' Disability7_Visible is raised too because in Browse mode visibility depends on
             ' whether Disability7 has a value.
@@ -150,8 +148,6 @@ Partial Public Class BookingPupilViewModel
             ' Prior checked state, taken before the value is touched, for PropertyModified.
             Dim oldValue = Not (Me.Disability8 Is Nothing)
             If (value = False) Then
-                Disability8 = Nothing
-            Else
                 Disability8 = Nothing
             End If
             RaisePropertyChanged(NameOf(Disability8_IsChecked))
@@ -882,8 +878,6 @@ Partial Public Class BookingPupilViewModel
             ' Read before EthnicGroup is reassigned, so PropertyModified receives the prior state.
             Dim oldValue = Not (Me.EthnicGroup Is Nothing)
             If (value = False) Then
-                EthnicGroup = Nothing
-            Else
                 EthnicGroup = Nothing
             End If
             RaisePropertyChanged(NameOf(EthnicGroup_IsChecked))
