@@ -638,7 +638,7 @@ Partial Public Class BookingPupilViewModel
                ' Contact1ID_Visible depends on HasValue in edit mode, so it is refreshed whenever
                ' the ID changes.
                RaisePropertyChanged("Contact1ID_Visible")
-               RaisePropertyChanged("Contact1ID_Contact1IDLK")
+               RaisePropertyChanged("Contact1ID_ContactLK")
             End If
             ItemModel.MarkAsModified()
             If Me.Attached Then
