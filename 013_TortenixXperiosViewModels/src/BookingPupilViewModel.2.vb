@@ -361,7 +361,7 @@ Partial Public Class BookingPupilViewModel
 					' In OnlyWhenData mode visibility depends on whether an ID is set, so Visible
 					' is re-raised together with the value.
 					RaisePropertyChanged("Contact2ID_Visible")
-					RaisePropertyChanged("Contact2ID_Contact2IDLK")
+					RaisePropertyChanged("Contact2ID_ContactLK")
 				End If
 				ItemModel.MarkAsModified()
 				If Attached Then
