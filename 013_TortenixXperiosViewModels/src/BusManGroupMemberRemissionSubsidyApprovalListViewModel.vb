@@ -174,10 +174,12 @@ Public Class BusManGroupMemberRemissionSubsidyApprovalListViewModel : Inherits D
     End Function
 
     Public Overrides Async Function InitialiseDataloadAsync() As Task(Of ServerReplyContext)
-        ' The ledger reply is not checked, so a failed ledger load does not stop the list from
-        ' loading.
-        Await Me.ContactLedgerViewModelCollection.InitialiseDataloadAsync()
-        Return Await Me.LoadRemissionSubsidyListAsync()
+        ' A failed ledger load does not stop the list from loading; its reply is returned once
+        ' the list has loaded.
+        Dim ledgerReply As ServerReplyContext = Await Me.ContactLedgerViewModelCollection.InitialiseDataloadAsync()
+        Dim listReply As ServerReplyContext = Await Me.LoadRemissionSubsidyListAsync()
+        If Not ledgerReply.Success Then Return ledgerReply
+        Return listReply
     End Function
 
     Public Async Function LoadRemissionSubsidyListAsync() As Task(Of ServerReplyContext)
