@@ -194,8 +194,9 @@ Public Class BusManTuitionApplicantRemissionSubsidyApprovalListViewModel
    ''' The contact ledger is loaded before the applicant list.
    ''' </summary>
    Public Overrides Async Function InitialiseDataloadAsync() As Task(Of Core.ServerReplyContext)
-      Await Me.ContactLedgerViewModelCollection.InitialiseDataloadAsync()
+      Dim wLedgerReply = Await Me.ContactLedgerViewModelCollection.InitialiseDataloadAsync()
       Dim wReply = Await Me.LoadRemissionSubsidyListAsync()
+      If Not wLedgerReply.Success Then Return wLedgerReply
       Return wReply
    End Function
 
