@@ -947,8 +947,6 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 VenueID = Nothing
                 ' setting external control's value to nothing only changes the value but does not alter the control's visibility
                 ' an additional call to re-check visibility is required
-            Else
-                VenueID = Nothing
 
             End If
             RaisePropertyChanged("VenueID_IsChecked")
