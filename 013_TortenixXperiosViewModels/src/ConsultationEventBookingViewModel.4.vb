@@ -246,7 +246,7 @@ Partial Public Class ConsultationEventBookingViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                Return TuitionApplicant_TuitionApplicantLK?.ServiceType
+                Return If(TuitionApplicant_TuitionApplicantLK?.ServiceType, Guid.Empty)
             End If
         End Get
     End Property
@@ -292,7 +292,7 @@ Partial Public Class ConsultationEventBookingViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                Return TuitionApplicant_TuitionApplicantLK?.VenueContactID
+                Return If(TuitionApplicant_TuitionApplicantLK?.VenueContactID, Guid.Empty)
             End If
         End Get
     End Property
@@ -428,7 +428,7 @@ Partial Public Class ConsultationEventBookingViewModel
                 ' without a record.
                 Return CDate("01-Jan-2000")
             Else
-                Return TuitionApplicant_TuitionApplicantLK?.ApplicationDateTime
+                Return If(TuitionApplicant_TuitionApplicantLK?.ApplicationDateTime, Date.MinValue)
             End If
         End Get
     End Property
