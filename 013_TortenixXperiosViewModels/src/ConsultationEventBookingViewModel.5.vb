@@ -176,7 +176,7 @@ Partial Public Class ConsultationEventBookingViewModel
     Public ReadOnly Property TuitionApplicant_HireRequired As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return TuitionApplicant_TuitionApplicantLK?.HireRequired
+            Return If(TuitionApplicant_TuitionApplicantLK?.HireRequired, False)
         End Get
     End Property
 
@@ -307,7 +307,7 @@ Partial Public Class ConsultationEventBookingViewModel
     Public ReadOnly Property TuitionApplicant_Activity As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return TuitionApplicant_TuitionApplicantLK?.Activity
+            Return If(TuitionApplicant_TuitionApplicantLK?.Activity, Guid.Empty)
         End Get
     End Property
 
@@ -521,7 +521,7 @@ Partial Public Class ConsultationEventBookingViewModel
         Get
             ' A design-mode amount of 1 is non-zero, so the field stays visible in the designer.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return TuitionApplicant_TuitionApplicantLK?.Bursary1Amt
+            Return If(TuitionApplicant_TuitionApplicantLK?.Bursary1Amt, 0D)
         End Get
     End Property
 
@@ -622,7 +622,7 @@ Partial Public Class ConsultationEventBookingViewModel
     Public ReadOnly Property TuitionApplicant_Bursary2Amt As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return TuitionApplicant_TuitionApplicantLK?.Bursary2Amt
+            Return If(TuitionApplicant_TuitionApplicantLK?.Bursary2Amt, 0D)
         End Get
     End Property
 
@@ -807,7 +807,7 @@ Partial Public Class ConsultationEventBookingViewModel
     Public ReadOnly Property TuitionApplicant_Discount As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return TuitionApplicant_TuitionApplicantLK?.Discount
+            Return If(TuitionApplicant_TuitionApplicantLK?.Discount, 0D)
         End Get
     End Property
 
