@@ -72,7 +72,7 @@ Partial Public Class CommunicationsViewModel
                 ' rejected.
                 If Me.Subject = "" Then
 
-                    BaseViewModel.DisplayErrorMessage("SendAsync Mail", "Please enter a subject", True)
+                    BaseViewModel.DisplayErrorMessage("Send Mail", "Please enter a subject", True)
                     Return New CommandReplyContext(True)
 
                 End If
@@ -81,7 +81,7 @@ Partial Public Class CommunicationsViewModel
                 ' Recipients with empty or Nothing addresses don't count.
                 If Me.SelectedMailRecipients.Where(Function(x) Not x.Email = "").Any = False Then
 
-                    BaseViewModel.DisplayErrorMessage("SendAsync Mail", "Please select at least one recipient with a valid email address", True)
+                    BaseViewModel.DisplayErrorMessage("Send Mail", "Please select at least one recipient with a valid email address", True)
                     Return New CommandReplyContext(True)
 
                 End If
