@@ -54,7 +54,7 @@ Partial Public Class CommunicationsViewModel
                     Dim newCallResult = Await WebLinkProxy.UpdateWebLinkModelAsync(WebLinkModel)
 
                     If newCallResult.Success = False Then
-                        DisplayErrorMessage("SendAsync Invitation", $"An email inviting {jrecipient.RecipiantName} to be a user failed due to error - {newCallResult.ErrorContext.Message}", True)
+                        DisplayErrorMessage("Send Invitation", $"An email inviting {jrecipient.RecipiantName} to be a user failed due to error - {newCallResult.ErrorContext.Message}", True)
                         Return
                     End If
 
@@ -102,6 +102,7 @@ Partial Public Class CommunicationsViewModel
                 For Each jrecipient In SelectedMailRecipients.Where(Function(x) x.Email <> "")
 
                     Dim UsedProperty_SubstitutionValues As String = ""
+                    Dim isFirstValue As Boolean = True
 
                     ' With no merge fields, each recipient's values are set to "", replacing
                     ' anything held before.
@@ -116,8 +117,9 @@ Partial Public Class CommunicationsViewModel
 
                                 For Each propertyname In UsedPropertyNames
                                     Dim SubstitutionValue = GetSub(propertyname, jrecipient.CommunicationInfoModel, ContactModelItem)
-                                    If UsedProperty_SubstitutionValues = "" Then
+                                    If isFirstValue Then
                                         UsedProperty_SubstitutionValues = $"{UsedProperty_SubstitutionValues}{SubstitutionValue}"
+                                        isFirstValue = False
                                     Else
                                         UsedProperty_SubstitutionValues = $"{UsedProperty_SubstitutionValues}|{SubstitutionValue}"
                                     End If
