@@ -27,7 +27,7 @@ Partial Public Class CommunicationsViewModel
             )
 
             If Not ServerReplyContext.Success Then
-                DisplayErrorMessage(XperiosLanguage.GetLanguageString("SendSecureMessage", "SendAsync Secure Message"), ServerReplyContext.ErrorContext, True, Nothing)
+                DisplayErrorMessage(XperiosLanguage.GetLanguageString("SendSecureMessage", "Send Secure Message"), ServerReplyContext.ErrorContext, True, Nothing)
                 ' Returning here leaves the dialog open and Modified unchanged, so the user can
                 ' retry.
                 Exit Function
