@@ -41,7 +41,7 @@ Partial Public Class CommunicationsViewModel
             ' Confirmation is only asked for list sends using more than one credit, so a single
             ' message goes out without a prompt.
             If MessageCredits > 1 AndAlso RecipientMode = RecipientModeEnum.List Then
-                Okay = Question(XperiosLanguage.GetLanguageString("SendMessage_Label", "SendAsync Message(s)?"),
+                Okay = Question(XperiosLanguage.GetLanguageString("SendMessage_Label", "Send Message(s)?"),
                                       XperiosLanguage.GetLanguageString("SendingThese_Label", "Sending this/these will use") & " " & MessageCredits.ToString & "/" & RemainingMessageCredits.ToString & " " &
                                       XperiosLanguage.GetLanguageString("RemainingCredits_Label", "of your remaining message credits"))
             End If
