@@ -745,7 +745,7 @@ Partial Public Class ConfigurationViewModel
                     ' View-mode visibility depends on whether a service type is set, so it has to
                     ' be re-evaluated whenever the value changes.
                     RaisePropertyChanged("PupilConsent2ServiceType_Visible")
-                    RaisePropertyChanged("PupilConsent2ServiceType_PupilConsent2ServiceTypeLK")
+                    RaisePropertyChanged("PupilConsent2ServiceType_ServiceTypeLK")
                 End If
                 PropertyModified("PupilConsent2ServiceType", Oldvalue)
             End If
