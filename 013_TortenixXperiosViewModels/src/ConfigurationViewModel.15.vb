@@ -420,7 +420,7 @@ Partial Public Class ConfigurationViewModel
                     ' This name is a plain string, so the compiler does not check it. Renaming
                     ' the lookup property will not update it, and the lookup would then stop
                     ' refreshing.
-                    RaisePropertyChanged("PupilConsent3ServiceType_PupilConsent3ServiceTypeLK")
+                    RaisePropertyChanged("PupilConsent3ServiceType_ServiceTypeLK")
                 End If
                 PropertyModified(NameOf(PupilConsent3ServiceType), valueBefore, True)
             End If
