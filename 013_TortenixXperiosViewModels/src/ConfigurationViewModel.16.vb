@@ -258,7 +258,7 @@ Partial Public Class ConfigurationViewModel
           ' Guid changes.
           RaisePropertyChanged(NameOf(PupilConsent4ServiceType_Visible))
           ' This property name is passed as a literal, so the compiler will not catch a rename.
-          RaisePropertyChanged("PupilConsent4ServiceType_PupilConsent4ServiceTypeLK")
+          RaisePropertyChanged("PupilConsent4ServiceType_ServiceTypeLK")
         End If
 
         ' Like the other setters, this records the change whether or not ChangePropertyValue
