@@ -52,7 +52,7 @@ Partial Public Class ConfigurationViewModel
                     ' Visibility in Details mode depends on whether a value is stored, so it is
                     ' re-evaluated after every change.
                     RaisePropertyChanged("PupilConsent5ServiceType_Visible")
-                    RaisePropertyChanged("PupilConsent5ServiceType_PupilConsent5ServiceTypeLK")
+                    RaisePropertyChanged("PupilConsent5ServiceType_ServiceTypeLK")
                 End If
                 ' Runs even when ChangePropertyValue reports no change.
                 PropertyModified("PupilConsent5ServiceType", oldValue, True)
@@ -697,7 +697,7 @@ Partial Public Class ConfigurationViewModel
                     ' Visibility in Details mode depends on HasValue, so it is re-raised with the
                     ' value.
                     RaisePropertyChanged("PupilConsent6ServiceType_Visible")
-                    RaisePropertyChanged("PupilConsent6ServiceType_PupilConsent6ServiceTypeLK")
+                    RaisePropertyChanged("PupilConsent6ServiceType_ServiceTypeLK")
                 End If
                 PropertyModified("PupilConsent6ServiceType", oldValue, True)
             End If
