@@ -181,9 +181,9 @@ Partial Public Class ConfigurationViewModel
                     Select Case ViewMode
                         Case CoreEnums.RecordCardModeEnum.View
                             ' Zero is both the fallback for a missing record and the code that
-                            ' formats as "Individual". In View mode an Individual booking type
-                            ' is therefore hidden exactly as if no record were linked.
-                            Return If(PupilConsent1ServiceType_BookingType = 0, False, True)
+                            ' formats as "Individual", so View mode hides the field only when no
+                            ' record is linked.
+                            Return If(PupilConsent1ServiceType_ServiceTypeLK Is Nothing, False, True)
                         Case Else
                             Return True
                     End Select
