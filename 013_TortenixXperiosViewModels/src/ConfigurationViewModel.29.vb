@@ -728,8 +728,8 @@ Partial Public Class ConfigurationViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 0
             End If
-            ' A missing lookup gives 0, which the visibility and formatting rules treat the same
-            ' as a stored 0.
+            ' A missing lookup gives 0, which the formatting rule treats the same as a stored 0.
+            ' The visibility rule checks the lookup itself.
             Return If(PupilConsent2ServiceType_ServiceTypeLK?.BookingType, 0)
         End Get
     End Property
@@ -778,10 +778,10 @@ Partial Public Class ConfigurationViewModel
                         Case ViewModeEnum.Inserting
                         Case ViewModeEnum.Updating
                         Case ViewModeEnum.Viewing
-                            ' When viewing, a booking type of 0 hides the field. 0 is also what
-                            ' the property returns when no lookup is loaded, and the value
-                            ' _Formatted turns into "Individual".
-                            If PupilConsent2ServiceType_BookingType = 0 Then Return False
+                            ' When viewing, the field is hidden only when no lookup is loaded.
+                            ' A booking type of 0 is the value _Formatted turns into
+                            ' "Individual".
+                            If PupilConsent2ServiceType_ServiceTypeLK Is Nothing Then Return False
                     End Select
                     Return True
             End Select
