@@ -437,7 +437,7 @@ Partial Public Class ConfigurationViewModel
             ' The design sample 0 formats as "Individual". The Display-mode rule hides the
             ' field only when no service type is loaded.
             If Bootstrapper.IsDesignMode Then Return 0
-            Return PupilConsent4ServiceType_ServiceTypeLK?.BookingType
+            Return If(PupilConsent4ServiceType_ServiceTypeLK?.BookingType, 0)
         End Get
     End Property
 
@@ -1202,7 +1202,7 @@ Partial Public Class ConfigurationViewModel
             ' The design sample 1 formats as "1" through the culture-dependent String.Format
             ' below.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return PupilConsent4ServiceType_ServiceTypeLK?.MultiActivityDiscountValue
+            Return If(PupilConsent4ServiceType_ServiceTypeLK?.MultiActivityDiscountValue, 0.0F)
         End Get
     End Property
 
