@@ -85,11 +85,11 @@ Partial Public Class ConfigurationViewModel
         Get
 
             ' In the designer 0 is returned. The formatted property shows it as "Individual", and
-            ' the Visible check treats it as empty.
+            ' the Visible check looks only at whether a service type is loaded.
             If Bootstrapper.IsDesignMode = True Then
                 Return 0
             Else
-                Return PupilConsent5ServiceType_ServiceTypeLK?.BookingType
+                Return If(PupilConsent5ServiceType_ServiceTypeLK?.BookingType, 0)
             End If
 
         End Get
@@ -150,10 +150,10 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If ViewMode = Nothing Then
-                        ' Integer = Nothing compares against 0, so a booking type of 0, the code
-                        ' shown as "Individual", counts as empty here and hides the field while
-                        ' ViewMode equals its default value.
-                        If PupilConsent5ServiceType_BookingType = Nothing Then
+                        ' A booking type of 0, the code shown as "Individual", is a real value,
+                        ' so the field is hidden, while ViewMode equals its default value, only
+                        ' when no service type is loaded.
+                        If PupilConsent5ServiceType_ServiceTypeLK Is Nothing Then
                             Return False
                         Else
                             Return True
@@ -731,7 +731,7 @@ Partial Public Class ConfigurationViewModel
                 ' in the designer.
                 Return 1
             Else
-                Return PupilConsent5ServiceType_ServiceTypeLK?.MultiActivityDiscountValue
+                Return If(PupilConsent5ServiceType_ServiceTypeLK?.MultiActivityDiscountValue, 0.0F)
             End If
 
         End Get
