@@ -553,7 +553,7 @@ Partial Public Class ConfigurationViewModel
     Public ReadOnly Property PupilConsent6ServiceType_BookingType As Int32
         Get
             If Bootstrapper.IsDesignMode Then Return 0
-            Return Me.PupilConsent6ServiceType_ServiceTypeLK?.BookingType
+            Return If(Me.PupilConsent6ServiceType_ServiceTypeLK?.BookingType, 0)
         End Get
     End Property
     Public ReadOnly Property PupilConsent6ServiceType_BookingType_Formatted() As String
@@ -594,7 +594,7 @@ Partial Public Class ConfigurationViewModel
                     If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         Select Case PupilConsent6ServiceType_BookingType
                             Case 0
-                                Return False
+                                Return PupilConsent6ServiceType_ServiceTypeLK IsNot Nothing
                             Case 1
                                 Return True
                             Case 2
