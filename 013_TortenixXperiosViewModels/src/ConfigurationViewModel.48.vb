@@ -387,7 +387,7 @@ Partial Public Class ConfigurationViewModel
                 ' The design value 1 is non-zero, so it passes the edit-mode empty check in
                 ' _Visible.
                 If Bootstrapper.IsDesignMode Then Return 1
-                Return PupilConsent6ServiceType_ServiceTypeLK?.MultiActivityDiscountValue
+                Return If(PupilConsent6ServiceType_ServiceTypeLK?.MultiActivityDiscountValue, 0.0F)
             End Get
         End Property
     ''' <summary>
