@@ -56,7 +56,7 @@ Partial Public Class ApplicationLineViewModel
                     ' In View mode, visibility depends on HasValue, so it changes whenever the
                     ' form is set or cleared.
                     RaisePropertyChanged("HireInformationForm_Visible")
-                    RaisePropertyChanged("HireInformationForm_HireInformationFormLK")
+                    RaisePropertyChanged("HireInformationForm_TortenixFormLK")
                 End If
                 ItemModel.MarkAsModified()
                 ' Only an attached line flags ParentCollection. A detached line updates its own
@@ -342,7 +342,7 @@ Partial Public Class ApplicationLineViewModel
                     ' Visibility in View mode follows HasValue, so it is refreshed with every real
                     ' change of the ID.
                     RaisePropertyChanged("InvoiceLineTransID_Visible")
-                    RaisePropertyChanged("InvoiceLineTransID_InvoiceLineTransIDLK")
+                    RaisePropertyChanged("InvoiceLineTransID_DLInvoiceLineLK")
                 End If
                 ItemModel.MarkAsModified()
                 If Attached Then
