@@ -333,6 +333,7 @@ Partial Public Class ApplicationLineViewModel
                 'Cant perform lookups if no ParentCollection or no BursaryLK lookup list available
                 Return Nothing
             ElseIf m_Bursary1_BursaryLK Is Nothing OrElse m_Bursary1_BursaryLK.ID <> Me.Bursary1 Then
+                m_Bursary1_BursaryLK = Nothing
                 'If current m_ is nothing OR <> current liteid then try and look up new value (or a new value)
                 If Me.ParentCollection IsNot Nothing Then
                     ' The search runs only when the cache is empty or holds another ID, so
@@ -475,6 +476,7 @@ Partial Public Class ApplicationLineViewModel
                 'Cant perform lookups if no ParentCollection or no BursaryLK lookup list available
                 Return Nothing
             ElseIf m_Bursary2_BursaryLK Is Nothing OrElse m_Bursary2_BursaryLK.ID <> Me.Bursary2 Then
+                m_Bursary2_BursaryLK = Nothing
                 'If current m_ is nothing OR <> current liteid then try and look up new value (or a new value)
                 If Me.ParentCollection IsNot Nothing Then
                     For Each item As LKBursaryViewModel In Me.ParentCollection.BursaryLK
