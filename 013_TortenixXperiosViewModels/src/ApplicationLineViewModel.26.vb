@@ -136,9 +136,10 @@ Partial Public Class ApplicationLineViewModel
                     ' The search runs only when the cache is empty or stale. Repeated reads with
                     ' an unchanged ExamBoardGrade cost no list scan.
                     If m_ExamBoardGrade_ExamBoardGradeLK Is Nothing OrElse m_ExamBoardGrade_ExamBoardGradeLK.ID <> ExamBoardGrade Then
+                        m_ExamBoardGrade_ExamBoardGradeLK = Nothing
                         If ParentCollection IsNot Nothing Then
-                            ' Exit For keeps the first entry whose ID matches. If no entry matches
-                            ' and nothing was cached before, Nothing is returned.
+                            ' Exit For keeps the first entry whose ID matches. If no entry matches,
+                            ' Nothing is returned.
                             For Each _LK As LKExamBoardGradeViewModel In ParentCollection.ExamBoardGradeLK
                                 If _LK.ID = ExamBoardGrade Then
                                     m_ExamBoardGrade_ExamBoardGradeLK = _LK
@@ -694,6 +695,7 @@ Partial Public Class ApplicationLineViewModel
                     ' A new search runs only when the cache is empty or its ID differs from
                     ' Gender. The first match wins.
                     If m_Gender_GenderLK Is Nothing OrElse m_Gender_GenderLK.ID <> Gender Then
+                        m_Gender_GenderLK = Nothing
                         If ParentCollection IsNot Nothing Then
                             For Each _LK As LKGenderViewModel In ParentCollection.GenderLK
                                 If _LK.ID = Gender Then
