@@ -196,6 +196,7 @@ Partial Public Class ApplicationLineViewModel
 				If m_MedicalInformationForm_TortenixFormLK IsNot Nothing AndAlso
 			   m_MedicalInformationForm_TortenixFormLK.ID = Me.MedicalInformationForm Then
 				ElseIf ParentCollection IsNot Nothing Then
+					m_MedicalInformationForm_TortenixFormLK = Nothing
 					' Only the first item with a matching ID is taken, so duplicate IDs in the
 					' lookup list resolve to the earliest one.
 					For Each Item As LKTortenixFormViewModel In ParentCollection.TortenixFormLK
@@ -206,6 +207,7 @@ Partial Public Class ApplicationLineViewModel
 					Next
 
 				Else
+					m_MedicalInformationForm_TortenixFormLK = Nothing
 					For Each Item As LKTortenixFormViewModel In Me.TortenixFormLK
 						If Item.ID = Me.MedicalInformationForm Then
 							m_MedicalInformationForm_TortenixFormLK = Item
