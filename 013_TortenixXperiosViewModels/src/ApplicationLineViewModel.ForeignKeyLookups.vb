@@ -8,6 +8,7 @@ Partial Public Class ApplicationLineViewModel
             If ExamBoardCentreLK Is Nothing Then Return Nothing
             ' The cached entry is kept while its ID equals ExamCentre; otherwise the list is searched again.
             If m_ExamCentre_ExamBoardCentreLK Is Nothing OrElse m_ExamCentre_ExamBoardCentreLK.ID <> ExamCentre Then
+                m_ExamCentre_ExamBoardCentreLK = Nothing
                 For Each lookupItem As LKExamBoardCentreViewModel In ExamBoardCentreLK
                     If lookupItem.ID = ExamCentre Then
                         m_ExamCentre_ExamBoardCentreLK = lookupItem
