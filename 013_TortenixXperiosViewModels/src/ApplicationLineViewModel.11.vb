@@ -17,8 +17,6 @@ Partial Public Class ApplicationLineViewModel
 
             If value = False Then
                 LedgerCode = Nothing
-            Else
-                LedgerCode = CType(Nothing, System.Nullable(Of System.Guid))
             End If
 
             ' Visibility is re-raised because ReadOnly visibility on insert depends on LedgerCode
@@ -213,8 +211,6 @@ Partial Public Class ApplicationLineViewModel
             ' the LinkedHireRemission setter.
             If value = False Then
                 LinkedHireRemission = Nothing
-            Else
-                LinkedHireRemission = CType(Nothing, System.Nullable(Of System.Guid))
             End If
 
             RaisePropertyChanged("LinkedHireRemission_IsChecked")
