@@ -237,7 +237,7 @@ Partial Public Class ApplicationLineViewModel
                 RaisePropertyChanged(NameOf(PupilID_Visible))
                 ' This lookup name is a plain string, so the compiler does not check it. Renaming
                 ' the lookup member will silently stop this notification.
-                RaisePropertyChanged("PupilID_PupilIDLK")
+                RaisePropertyChanged("PupilID_PupilLK")
             End If
 
             ItemModel.MarkAsModified()
