@@ -642,8 +642,8 @@ Partial Public Class ApplicationLineViewModel
           Me.RaisePropertyChanged("TransferedFrom_Visible")
 
         ' The lookup-bound property is raised as well, so a control bound to
-        ' TransferedFrom_TransferedFromLK re-reads after TransferedFrom changes.
-        Me.RaisePropertyChanged("TransferedFrom_TransferedFromLK")
+        ' TransferedFrom_TuitionApplicantLK re-reads after TransferedFrom changes.
+        Me.RaisePropertyChanged("TransferedFrom_TuitionApplicantLK")
 
         End If
         ItemModel.MarkAsModified()
