@@ -90,7 +90,7 @@ Partial Public Class ApplicationLineViewModel
             ' Design mode returns False before the lookup is read, so the designer never depends
             ' on a loaded pupil.
             If Bootstrapper.IsDesignMode Then Return False
-            Return PupilID_PupilLK?.YoungCarer
+            Return If(PupilID_PupilLK?.YoungCarer, False)
         End Get
     End Property
 
@@ -416,7 +416,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             ' Nothing assigned to a Boolean is False, so the designer shows this option as unset.
             If Bootstrapper.IsDesignMode Then Return Nothing
-            Return PupilID_PupilLK?.Contact1ShareInfoAllowed
+            Return If(PupilID_PupilLK?.Contact1ShareInfoAllowed, False)
         End Get
     End Property
 
@@ -458,7 +458,7 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property PupilID_Contact2ShareInfoAllowed As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return Nothing
-            Return PupilID_PupilLK?.Contact2ShareInfoAllowed
+            Return If(PupilID_PupilLK?.Contact2ShareInfoAllowed, False)
         End Get
     End Property
 
