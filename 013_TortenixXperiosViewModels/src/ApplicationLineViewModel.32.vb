@@ -375,7 +375,7 @@ Partial Public Class ApplicationLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return PupilID_PupilLK?.ConsentGiven2
+                Return If(PupilID_PupilLK?.ConsentGiven2, False)
             End If
         End Get
     End Property
@@ -417,7 +417,7 @@ Partial Public Class ApplicationLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return PupilID_PupilLK?.ConsentGiven3
+                Return If(PupilID_PupilLK?.ConsentGiven3, False)
             End If
         End Get
     End Property
@@ -459,7 +459,7 @@ Partial Public Class ApplicationLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return PupilID_PupilLK?.ConsentGiven4
+                Return If(PupilID_PupilLK?.ConsentGiven4, False)
             End If
         End Get
     End Property
@@ -501,7 +501,7 @@ Partial Public Class ApplicationLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return PupilID_PupilLK?.ConsentGiven5
+                Return If(PupilID_PupilLK?.ConsentGiven5, False)
             End If
         End Get
     End Property
@@ -543,7 +543,7 @@ Partial Public Class ApplicationLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return PupilID_PupilLK?.ConsentGiven6
+                Return If(PupilID_PupilLK?.ConsentGiven6, False)
             End If
         End Get
     End Property
@@ -684,7 +684,7 @@ Partial Public Class ApplicationLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                Return ResourceGroup_ResourceGroupLK?.VATCode
+                Return If(ResourceGroup_ResourceGroupLK?.VATCode, Guid.Empty)
             End If
         End Get
     End Property
@@ -727,7 +727,7 @@ Partial Public Class ApplicationLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                Return ResourceGroup_ResourceGroupLK?.LedgerCode
+                Return If(ResourceGroup_ResourceGroupLK?.LedgerCode, Guid.Empty)
             End If
         End Get
     End Property
