@@ -314,7 +314,7 @@ Partial Public Class ApplicationLineViewModel
                     ' Visibility and the lookup property both depend on Contact1ID, so they
                     ' are re-raised together with it.
                     RaisePropertyChanged("Contact1ID_Visible")
-                    RaisePropertyChanged("Contact1ID_Contact1IDLK")
+                    RaisePropertyChanged("Contact1ID_ContactLK")
                 End If
                 ItemModel.MarkAsModified()
                 If Me.Attached Then ParentCollection.Modified = True
@@ -697,9 +697,6 @@ Partial Public Class ApplicationLineViewModel
             Dim val As Guid? = Contact1RelationshipType
             Dim oldValue As Boolean = val.HasValue
             If Not value Then
-                val = Nothing
-                Contact1RelationshipType = val
-            Else
                 val = Nothing
                 Contact1RelationshipType = val
             End If
