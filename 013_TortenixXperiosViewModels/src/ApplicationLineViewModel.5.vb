@@ -357,7 +357,7 @@ Partial Public Class ApplicationLineViewModel
                     ' The lookup member is named with a string literal, so a rename of that
                     ' member is not caught here the way NameOf catches renames. Keep this text
                     ' in step with its name.
-                    RaisePropertyChanged("Contact2ID_Contact2IDLK")
+                    RaisePropertyChanged("Contact2ID_ContactLK")
                 End If
                 ItemModel.MarkAsModified()
                 If Attached() Then ParentCollection.Modified = True
@@ -877,12 +877,10 @@ Partial Public Class ApplicationLineViewModel
             Return Contact2RelationshipType.HasValue
         End Get
         Set(value As Boolean)
-            ' Captured before either branch assigns, so PropertyModified records the prior
-            ' checked state.
+            ' Captured before the assignment, so PropertyModified records the prior checked
+            ' state.
             Dim vOldValue As Boolean = Contact2RelationshipType.HasValue
             If Not (value) Then
-                Contact2RelationshipType = CType(Nothing, Guid?)
-            Else
                 Contact2RelationshipType = CType(Nothing, Guid?)
             End If
             RaisePropertyChanged(NameOf(Contact2RelationshipType_IsChecked))
