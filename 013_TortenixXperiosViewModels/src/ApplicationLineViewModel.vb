@@ -624,8 +624,6 @@ Partial Public Class ApplicationLineViewModel
             Dim OldValue As Boolean = ActivityID.HasValue
             If value = False Then
                 ActivityID = Nothing
-            Else
-                ActivityID = Nothing
             End If
             ' Both the checkbox and the visibility are re-notified on every call, whatever value
             ' was assigned.
