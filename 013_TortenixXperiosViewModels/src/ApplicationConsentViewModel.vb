@@ -2079,7 +2079,7 @@ Public Class ApplicationConsentViewModel
             If ChangePropertyValue(ItemModel.RequestConnectionID, value, "RequestConnectionID") Then
                 RaisePropertyChanged("RequestConnectionID")
                 RaisePropertyChanged("RequestConnectionID_Visible")
-                RaisePropertyChanged("RequestConnectionID_RequestConnectionIDLK")
+                RaisePropertyChanged("RequestConnectionID_RequestConnectionLK")
             End If
             ' The modified flags are set on every assignment, including the one made through
             ' RequestConnectionID_RequestConnectionLK.
