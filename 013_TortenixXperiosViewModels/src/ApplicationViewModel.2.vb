@@ -616,7 +616,7 @@ Partial Public Class ApplicationViewModel
                     RaisePropertyChanged("InvoiceTransID_Visible")
                     ' The lookup-selection property is notified as well, so the combo shows
                     ' the entry that matches the new InvoiceTransID.
-                    RaisePropertyChanged("InvoiceTransID_InvoiceTransIDLK")
+                    RaisePropertyChanged("InvoiceTransID_DLInvoiceLK")
                 End If
                 ItemModel.MarkAsModified()
                 If Attached Then ParentCollection.Modified = True
