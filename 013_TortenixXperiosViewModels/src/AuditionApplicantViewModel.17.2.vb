@@ -54,11 +54,12 @@ Partial Public Class AuditionApplicantViewModel
                     If ParentCollection IsNot Nothing AndAlso ParentCollection.InterestSourceLK Is Nothing Then Return Nothing
                     If ParentCollection Is Nothing AndAlso InterestSourceLK Is Nothing Then Return Nothing
 
-                    ' The cache is reused while its ID still equals InterestSource. The list is
-                    ' scanned again only after the ID changed or before the first lookup. OrElse
-                    ' keeps .ID from being read on Nothing.
+                    ' The cache is reused while its ID still equals InterestSource. Otherwise it
+                    ' is cleared and the list scanned again. OrElse keeps .ID from being read on
+                    ' Nothing.
                     If m_InterestSource_InterestSourceLK Is Nothing OrElse
                        m_InterestSource_InterestSourceLK.ID <> InterestSource Then
+                        m_InterestSource_InterestSourceLK = Nothing
 
                         ' Rows inside a collection read the lookup list shared by that collection.
                         ' A standalone row uses its own list. The first matching ID wins.
@@ -160,10 +161,11 @@ Partial Public Class AuditionApplicantViewModel
                     If ParentCollection IsNot Nothing AndAlso ParentCollection.LeaveReasonLK Is Nothing Then Return Nothing
                     If ParentCollection Is Nothing AndAlso LeaveReasonLK Is Nothing Then Return Nothing
 
-                    ' The cached lookup is reused while its ID matches LeaveReason. A new scan
-                    ' happens only when the ID differs or nothing is cached yet.
+                    ' The cached lookup is reused while its ID matches LeaveReason. Otherwise it is
+                    ' cleared and the list scanned again.
                     If m_LeaveReason_LeaveReasonLK Is Nothing OrElse
                        m_LeaveReason_LeaveReasonLK.ID <> LeaveReason Then
+                        m_LeaveReason_LeaveReasonLK = Nothing
 
                         ' A collection member searches the collection's list and a standalone row
                         ' searches its own. The scan stops at the first matching ID.
