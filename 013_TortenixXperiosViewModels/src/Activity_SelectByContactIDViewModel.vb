@@ -524,8 +524,8 @@ Inherits ListItemBaseViewModel
     End Property
 
     ''' <summary>
-    ''' The getter reports whether an associated hire ID is present. The setter assigns Nothing on
-    ''' both branches, so toggling the box either way leaves the ID empty.
+    ''' The getter reports whether an associated hire ID is present. Unticking clears the ID;
+    ''' ticking keeps it.
     ''' </summary>
     Public Property AssociatedHireID_IsChecked() As Boolean
         Get
@@ -536,8 +536,6 @@ Inherits ListItemBaseViewModel
             ' checkbox state.
             Dim oldValue As Boolean = Me.AssociatedHireID.HasValue
             If value = False Then
-                Me.AssociatedHireID = Nothing
-            Else
                 Me.AssociatedHireID = Nothing
             End If
             RaisePropertyChanged("AssociatedHireID_IsChecked")
@@ -609,8 +607,7 @@ Inherits ListItemBaseViewModel
     End Property
 
     ''' <summary>
-    ''' The getter reports whether a booker is set. Both setter branches assign Nothing, so the
-    ''' checkbox can only leave Booker empty.
+    ''' The getter reports whether a booker is set. Unticking clears Booker; ticking keeps it.
     ''' </summary>
     Public Property Booker_IsChecked() As Boolean
         Get
@@ -619,8 +616,6 @@ Inherits ListItemBaseViewModel
         Set(value As Boolean)
             Dim oldValue As Boolean = Me.Booker.HasValue
             If value = False Then
-                Me.Booker = Nothing
-            Else
                 Me.Booker = Nothing
             End If
             RaisePropertyChanged("Booker_IsChecked")
@@ -691,7 +686,7 @@ Inherits ListItemBaseViewModel
     End Property
 
     ''' <summary>
-    ''' The getter reports whether a debtor is set. Both setter branches assign Nothing.
+    ''' The getter reports whether a debtor is set. Unticking clears Debtor; ticking keeps it.
     ''' </summary>
     Public Property Debtor_IsChecked() As Boolean
         Get
@@ -700,8 +695,6 @@ Inherits ListItemBaseViewModel
         Set(value As Boolean)
             Dim oldValue As Boolean = Me.Debtor.HasValue
             If value = False Then
-                Me.Debtor = Nothing
-            Else
                 Me.Debtor = Nothing
             End If
             RaisePropertyChanged("Debtor_IsChecked")
@@ -954,8 +947,8 @@ Inherits ListItemBaseViewModel
     End Property
 
     ''' <summary>
-    ''' The getter reports whether an invoice transaction ID is set. Both setter branches assign
-    ''' Nothing.
+    ''' The getter reports whether an invoice transaction ID is set. Unticking clears it; ticking
+    ''' keeps it.
     ''' </summary>
     Public Property InvoiceTransID_IsChecked() As Boolean
         Get
@@ -964,8 +957,6 @@ Inherits ListItemBaseViewModel
         Set(value As Boolean)
             Dim oldValue As Boolean = Me.InvoiceTransID.HasValue
             If value = False Then
-                Me.InvoiceTransID = Nothing
-            Else
                 Me.InvoiceTransID = Nothing
             End If
             RaisePropertyChanged("InvoiceTransID_IsChecked")
@@ -1278,7 +1269,7 @@ Inherits ListItemBaseViewModel
     End Property
 
     ''' <summary>
-    ''' The getter reports whether a pupil is linked. Both setter branches assign Nothing.
+    ''' The getter reports whether a pupil is linked. Unticking clears PupilID; ticking keeps it.
     ''' </summary>
     Public Property PupilID_IsChecked() As Boolean
         Get
@@ -1287,8 +1278,6 @@ Inherits ListItemBaseViewModel
         Set(value As Boolean)
             Dim oldValue As Boolean = Me.PupilID.HasValue
             If value = False Then
-                Me.PupilID = Nothing
-            Else
                 Me.PupilID = Nothing
             End If
             RaisePropertyChanged("PupilID_IsChecked")
