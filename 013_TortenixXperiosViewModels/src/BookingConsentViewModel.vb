@@ -1534,7 +1534,7 @@ Dim oldValue = ItemModel.RequestConnectionID
 If ChangePropertyValue(ItemModel.RequestConnectionID, value, "RequestConnectionID") Then
 RaisePropertyChanged("RequestConnectionID")
 RaisePropertyChanged("RequestConnectionID_Visible")
-RaisePropertyChanged("RequestConnectionID_RequestConnectionIDLK")
+RaisePropertyChanged("RequestConnectionID_RequestConnectionLK")
 End If
 ' Runs even when the same connection is assigned again, so the record is still marked
 ' modified.
@@ -1657,7 +1657,7 @@ End If
 End Get
 Set(value As List(Of LKRequestConnectionViewModel))
 If ChangePropertyValue(Of List(Of LKRequestConnectionViewModel))(m_RequestConnectionLK, value, "") Then
-RaisePropertyChanged("RequestConnection")
+RaisePropertyChanged("RequestConnectionLK")
 End If
 End Set
 End Property
@@ -2957,10 +2957,8 @@ End Function
 
 Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
     If Not LookupsLoaded Then
-        ' The flag is set before the await. A second call made while the first is still
-        ' fetching goes straight to LoadLookupsCompletedAsync and does not start another
-        ' fetch.
-        LookupsLoaded = True
+        ' The flag is set only once the list has arrived. A second call made while the first
+        ' is still fetching starts its own fetch.
         ' After ConfigureAwait(False) the rest of this method can continue on a thread-pool
         ' thread instead of the caller's context, and the notifications below are raised from
         ' there.
@@ -2971,9 +2969,10 @@ Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
                 RequestConnectionLKList.Add(New LKRequestConnectionViewModel With {.LKRequestConnectionModel = LKM})
             Next
             Me.RequestConnectionLK = RequestConnectionLKList
+            LookupsLoaded = True
         Else
             ' On failure the stored list is empty rather than Nothing, so a later Count on it
-            ' reads 0 instead of throwing.
+            ' reads 0 instead of throwing. LookupsLoaded stays unset, so a later call retries.
             Me.RequestConnectionLK = New List(Of LKRequestConnectionViewModel)
         End If
         ' Raised whether the fetch succeeded or failed, so bound lists refresh in both cases.
@@ -2982,9 +2981,9 @@ Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
     End If
     ' Runs on every call, including calls where lookups were already loaded.
     Await LoadLookupsCompletedAsync()
-    ' The result is True even when the proxy call failed. A failed fetch shows up only as an
-    ' empty list.
-    Return True
+    ' Returns whether the list is loaded, so the LookupsLoaded value set by the caller
+    ' stays False after a failed fetch.
+    Return LookupsLoaded
 End Function
 
 End Class
