@@ -34,7 +34,7 @@ Partial Public Class ExamSessionViewModel
     Public Overrides Sub AfterViewModeChanged()
 
         If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
-            Me.SetImageDescription(Me.ExamSessionDsc + " " + FullDsc)
+            Me.SetImageDescription(Me.ExamSessionDsc + ". " + FullDsc)
         End If
 
     End Sub
