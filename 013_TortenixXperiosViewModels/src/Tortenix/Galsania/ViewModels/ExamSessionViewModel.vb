@@ -33,8 +33,10 @@ Partial Public Class ExamSessionViewModel
                 RaisePropertyChanged("RequestPrerequisiteDate_Visible")
             Case "AcademicYear"
                 ' Changing the academic year overwrites any start and end dates typed by hand.
-                Me.StartDate = Me.AcademicYear_AcademicYearLK.YearStart
-                Me.EndDate = Me.AcademicYear_AcademicYearLK.YearEnd
+                If Me.AcademicYear_AcademicYearLK IsNot Nothing Then
+                    Me.StartDate = Me.AcademicYear_AcademicYearLK.YearStart
+                    Me.EndDate = Me.AcademicYear_AcademicYearLK.YearEnd
+                End If
             Case "StartDate", "EndDate"
                 RaisePropertyChanged("StartMinDate")
                 RaisePropertyChanged("StartMaxDate")
