@@ -758,9 +758,9 @@ Public Class ApplicationAuditionItemViewModel
       Return ExamYear.HasValue
     End Get
     Set(value As Boolean)
-      ' The value passed in is not used, so the checkbox cannot set or clear the year. It only
-      ' re-reads ExamYear.HasValue through the notifications.
+      ' Un-ticking clears the year; ticking keeps it and fills no default.
       Dim _Changed As Boolean = ExamYear.HasValue
+      If value = False Then ExamYear = Nothing
       RaisePropertyChanged("ExamYear_IsChecked")
       RaisePropertyChanged("ExamYear_Visible")
       PropertyModified("ExamYear_IsChecked", _Changed, True)
