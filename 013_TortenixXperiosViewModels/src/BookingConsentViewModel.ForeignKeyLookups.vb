@@ -4,9 +4,11 @@ Partial Public Class BookingConsentViewModel
 
     Public Property RequestConnectionID_RequestConnectionLK As LKRequestConnectionViewModel
         Get
+            If Not RequestConnectionID.HasValue Then Return Nothing
             If RequestConnectionLK Is Nothing Then Return Nothing
             ' The cached entry is kept while its ID equals RequestConnectionID; otherwise the list is searched again.
             If m_RequestConnectionID_RequestConnectionLK Is Nothing OrElse m_RequestConnectionID_RequestConnectionLK.ID <> RequestConnectionID Then
+                m_RequestConnectionID_RequestConnectionLK = Nothing
                 For Each lookupItem As LKRequestConnectionViewModel In RequestConnectionLK
                     If lookupItem.ID = RequestConnectionID Then
                         m_RequestConnectionID_RequestConnectionLK = lookupItem
