@@ -343,7 +343,7 @@ Partial Public Class BookingLineViewModel
                     ' Visibility and the linked lookup selection depend on this value, so they
                     ' are refreshed only when it actually changed.
                     RaisePropertyChanged("TransferedFrom_Visible")
-                    RaisePropertyChanged("TransferedFrom_TransferedFromLK")
+                    RaisePropertyChanged("TransferedFrom_TuitionApplicantLK")
                 End If
                 ItemModel.MarkAsModified()
                 If (Attached) Then
