@@ -46,7 +46,7 @@ Partial Public Class BookingLineViewModel
                     ' together with the value.
                     RaisePropertyChanged(NameOf(Bursary1))
                     RaisePropertyChanged(NameOf(Bursary1_Visible))
-                    RaisePropertyChanged("Bursary1_Bursary1LK")
+                    RaisePropertyChanged("Bursary1_BursaryLK")
                 End If
 
                 'Mark as modified to ensure header knows if anythings changed
@@ -278,7 +278,7 @@ Partial Public Class BookingLineViewModel
                 If Me.ChangePropertyValue(ItemModel.Bursary2, value) = True Then
                     RaisePropertyChanged(NameOf(Bursary2))
                     RaisePropertyChanged(NameOf(Bursary2_Visible))
-                    RaisePropertyChanged("Bursary2_Bursary2LK")
+                    RaisePropertyChanged("Bursary2_BursaryLK")
                 End If
 
                 'Mark as modified to ensure header knows if anythings changed
