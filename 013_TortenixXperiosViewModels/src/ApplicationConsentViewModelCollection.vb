@@ -247,8 +247,8 @@ Public Class ApplicationConsentViewModelCollection
 
             Dim ServerReply As ServerLKModelListReplyContext(Of LKRequestConnectionModel)
 
-            ' If the server call fails, an empty list is stored and LookupsLoaded still
-            ' becomes True, so the lookup is not retried until that flag is reset.
+            ' If the server call fails, an empty list is stored and LookupsLoaded stays False,
+            ' so a later call retries the lookup.
             ' AvailableRequestConnectionLK is raised because it is derived from this list.
             If Not IsDependancyViewModel Then
 
@@ -288,12 +288,12 @@ Public Class ApplicationConsentViewModelCollection
             End If
 
             'All Lookups were loaded
-            LookupsLoaded = True
+            LookupsLoaded = IsDependancyViewModel OrElse ServerReply.Success
 
         End If
 
         'Done
-        Return True
+        Return LookupsLoaded
 
     End Function
 
