@@ -137,7 +137,7 @@ Partial Public Class BookingLineViewModel
 			If Bootstrapper.IsDesignMode Then
 				Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 			End If
-			Return TransferedFrom_TuitionApplicantLK?.ServiceType
+			Return If(TransferedFrom_TuitionApplicantLK?.ServiceType, Guid.Empty)
 		End Get
 	End Property
 	Public ReadOnly Property TransferedFrom_ServiceType_Label As String
@@ -179,7 +179,7 @@ Partial Public Class BookingLineViewModel
 			If Bootstrapper.IsDesignMode Then
 				Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 			End If
-			Return TransferedFrom_TuitionApplicantLK?.VenueContactID
+			Return If(TransferedFrom_TuitionApplicantLK?.VenueContactID, Guid.Empty)
 		End Get
 	End Property
 	Public ReadOnly Property TransferedFrom_VenueContactID_Label As String
@@ -303,7 +303,7 @@ Partial Public Class BookingLineViewModel
 			If Bootstrapper.IsDesignMode Then
 				Return "01-Jan-2000"
 			End If
-			Return TransferedFrom_TuitionApplicantLK?.ApplicationDateTime
+			Return If(TransferedFrom_TuitionApplicantLK?.ApplicationDateTime, Date.MinValue)
 		End Get
 	End Property
 	''' <summary>
