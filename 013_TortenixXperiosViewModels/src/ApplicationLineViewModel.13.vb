@@ -879,6 +879,10 @@ Partial Public Class ApplicationLineViewModel
         Set(value As Boolean)
             Dim oldFlag As Boolean = RequestReason.HasValue
 
+            If value = False Then
+                RequestReason = Nothing
+            End If
+
             RaisePropertyChanged(NameOf(RequestReason_IsChecked))
             RaisePropertyChanged(NameOf(RequestReason_Visible))
             PropertyModified(NameOf(RequestReason_IsChecked), oldFlag, True)
