@@ -266,8 +266,6 @@ Partial Public Class BookingPupilViewModel
       Dim OldValue As Boolean = PupilID.HasValue
       If Value = False Then
         PupilID = Nothing
-      Else
-        PupilID = Nothing
       End If
       RaisePropertyChanged("PupilID_IsChecked")
       RaisePropertyChanged("PupilID_Visible")
@@ -460,8 +458,6 @@ Partial Public Class BookingPupilViewModel
     Set
       Dim OldValue As Boolean = SchoolID.HasValue
       If Value = False Then
-        SchoolID = Nothing
-      Else
         SchoolID = Nothing
       End If
       RaisePropertyChanged("SchoolID_IsChecked")
