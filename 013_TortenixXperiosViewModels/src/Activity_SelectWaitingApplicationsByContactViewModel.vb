@@ -703,7 +703,7 @@ Public Class Activity_SelectWaitingApplicationsByContactViewModel
             ' checked state.
             Dim bCurrent As Boolean = AssociatedHireID IsNot Nothing
 
-            AssociatedHireID = If(value, Nothing, CType(Nothing, System.Nullable(Of Guid)))
+            If Not value Then AssociatedHireID = Nothing
 
             RaisePropertyChanged("AssociatedHireID_IsChecked")
             RaisePropertyChanged("AssociatedHireID_Visible")
@@ -813,7 +813,7 @@ Public Class Activity_SelectWaitingApplicationsByContactViewModel
 
             Dim bCurrent As Boolean = Booker IsNot Nothing
 
-            Booker = If(value, Nothing, CType(Nothing, System.Nullable(Of Guid)))
+            If Not value Then Booker = Nothing
 
             RaisePropertyChanged("Booker_IsChecked")
             RaisePropertyChanged("Booker_Visible")
@@ -921,7 +921,7 @@ Public Class Activity_SelectWaitingApplicationsByContactViewModel
 
             Dim bCurrent As Boolean = Debtor IsNot Nothing
 
-            Debtor = If(value, Nothing, CType(Nothing, System.Nullable(Of Guid)))
+            If Not value Then Debtor = Nothing
 
             RaisePropertyChanged("Debtor_IsChecked")
             RaisePropertyChanged("Debtor_Visible")
@@ -1160,6 +1160,8 @@ Public Class Activity_SelectWaitingApplicationsByContactViewModel
 
             Dim bCurrent As Boolean = HireAvailable IsNot Nothing
 
+            If Not value Then HireAvailable = Nothing
+
             RaisePropertyChanged("HireAvailable_IsChecked")
             RaisePropertyChanged("HireAvailable_Visible")
             PropertyModified("HireAvailable_IsChecked", bCurrent, True)
@@ -1265,6 +1267,8 @@ Public Class Activity_SelectWaitingApplicationsByContactViewModel
         Set(value As Boolean)
 
             Dim bCurrent As Boolean = InvoiceTransID IsNot Nothing
+
+            If Not value Then InvoiceTransID = Nothing
 
             RaisePropertyChanged("InvoiceTransID_IsChecked")
             RaisePropertyChanged("InvoiceTransID_Visible")
@@ -1746,7 +1750,7 @@ Public Class Activity_SelectWaitingApplicationsByContactViewModel
 
             Dim bCurrent As Boolean = PupilID IsNot Nothing
 
-            PupilID = If(value, Nothing, CType(Nothing, System.Nullable(Of Guid)))
+            If Not value Then PupilID = Nothing
 
             RaisePropertyChanged("PupilID_IsChecked")
             RaisePropertyChanged("PupilID_Visible")

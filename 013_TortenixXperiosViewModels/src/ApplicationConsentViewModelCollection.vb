@@ -158,6 +158,11 @@ Public Class ApplicationConsentViewModelCollection
             ' gets the reply from the last step that ran.
             ServerReply = Await proxy.UpdateApplicationConsentListAsync(ItemList)
 
+            'Break on server error
+            If Not ServerReply.Success Then
+                Return ServerReply
+            End If
+
             'Execute After Update Code
             For Each ApplicationConsentViewModel In VmList.Where(Function(x) Not x.ItemModelBase Is Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted)
 
@@ -242,8 +247,8 @@ Public Class ApplicationConsentViewModelCollection
 
             Dim ServerReply As ServerLKModelListReplyContext(Of LKRequestConnectionModel)
 
-            ' If the server call fails, an empty list is stored and LookupsLoaded still
-            ' becomes True, so the lookup is not retried until that flag is reset.
+            ' If the server call fails, an empty list is stored and LookupsLoaded stays False,
+            ' so a later call retries the lookup.
             ' AvailableRequestConnectionLK is raised because it is derived from this list.
             If Not IsDependancyViewModel Then
 
@@ -276,19 +281,19 @@ Public Class ApplicationConsentViewModelCollection
 
                 'Raise Property Change to Update User Interface
                 RaisePropertyChanged("AvailableRequestConnectionLK")
-                ' The property name is raised as written, so bindings on it are refreshed
+                ' The lookup list itself is raised too, so bindings on it are refreshed
                 ' along with the filtered list.
-                RaisePropertyChanged("RequestConnectionID_DisplayName")
+                RaisePropertyChanged("RequestConnectionLK")
 
             End If
 
             'All Lookups were loaded
-            LookupsLoaded = True
+            LookupsLoaded = IsDependancyViewModel OrElse ServerReply.Success
 
         End If
 
         'Done
-        Return True
+        Return LookupsLoaded
 
     End Function
 

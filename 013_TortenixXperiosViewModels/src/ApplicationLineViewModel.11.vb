@@ -17,8 +17,6 @@ Partial Public Class ApplicationLineViewModel
 
             If value = False Then
                 LedgerCode = Nothing
-            Else
-                LedgerCode = CType(Nothing, System.Nullable(Of System.Guid))
             End If
 
             ' Visibility is re-raised because ReadOnly visibility on insert depends on LedgerCode
@@ -213,8 +211,6 @@ Partial Public Class ApplicationLineViewModel
             ' the LinkedHireRemission setter.
             If value = False Then
                 LinkedHireRemission = Nothing
-            Else
-                LinkedHireRemission = CType(Nothing, System.Nullable(Of System.Guid))
             End If
 
             RaisePropertyChanged("LinkedHireRemission_IsChecked")
@@ -449,7 +445,7 @@ Partial Public Class ApplicationLineViewModel
                 If ChangePropertyValue(ItemModel.MedicalInformationForm, value, "MedicalInformationForm") Then
                     RaisePropertyChanged("MedicalInformationForm")
                     RaisePropertyChanged("MedicalInformationForm_Visible")
-                    RaisePropertyChanged("MedicalInformationForm_MedicalInformationFormLK")
+                    RaisePropertyChanged("MedicalInformationForm_TortenixFormLK")
                 End If
 
                 'Mark the underlying data as modified so that the update functions will be called

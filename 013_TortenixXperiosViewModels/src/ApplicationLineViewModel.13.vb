@@ -237,7 +237,7 @@ Partial Public Class ApplicationLineViewModel
                 RaisePropertyChanged(NameOf(PupilID_Visible))
                 ' This lookup name is a plain string, so the compiler does not check it. Renaming
                 ' the lookup member will silently stop this notification.
-                RaisePropertyChanged("PupilID_PupilIDLK")
+                RaisePropertyChanged("PupilID_PupilLK")
             End If
 
             ItemModel.MarkAsModified()
@@ -476,8 +476,6 @@ Partial Public Class ApplicationLineViewModel
 
             If value = False Then
                 Remission = Nothing
-            Else
-                Remission = Nothing
             End If
 
             RaisePropertyChanged(NameOf(Remission_IsChecked))
@@ -689,8 +687,6 @@ Partial Public Class ApplicationLineViewModel
 
             If value = False Then
                 RemissionEvidence = Nothing
-            Else
-                RemissionEvidence = Nothing
             End If
 
             RaisePropertyChanged(NameOf(RemissionEvidence_IsChecked))
@@ -882,6 +878,10 @@ Partial Public Class ApplicationLineViewModel
         End Get
         Set(value As Boolean)
             Dim oldFlag As Boolean = RequestReason.HasValue
+
+            If value = False Then
+                RequestReason = Nothing
+            End If
 
             RaisePropertyChanged(NameOf(RequestReason_IsChecked))
             RaisePropertyChanged(NameOf(RequestReason_Visible))

@@ -81,7 +81,7 @@ Partial Public Class ApplicationLineViewModelCollection
             iReply = Await iProxy.UpdateApplicationLineModelListAsync(iList)
 
             For Each iItemVM In Me.VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso
-                                                              x.ItemModelBase.WasAddedOrModifiedOrDeleted())
+                                                              x.ItemModelBase.WasAddedOrModifiedOrDeleted() AndAlso iList.Contains(x.ItemModel))
                 'Update all lookups to point to correct records
                 iReply = Await iItemVM.AfterUpdateUserCodeAsync()
                 ' Returning here skips the wrap-up and accept steps, so no line has its
@@ -106,7 +106,7 @@ Partial Public Class ApplicationLineViewModelCollection
         Next
 
         'Accept changes
-        For Each iItemVM In Me.VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted()).ToList
+        For Each iItemVM In Me.VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted() AndAlso iList.Contains(x.ItemModel)).ToList
             iItemVM.ItemModel.AcceptAllChanges()
             If iItemVM.ItemModel.ObjectState = ObjectStateEnum.Deleted Then Me.VmList.Remove(iItemVM)
         Next

@@ -92,8 +92,6 @@ Partial Public Class ApplicationViewModel
             Dim oldValue As Boolean = Debtor.HasValue
             If value = False Then
                 Debtor = Nothing
-            Else
-                Debtor = Nothing
             End If
             ' The view re-reads the check box and the visibility after the assignment, because
             ' both are derived from Debtor.HasValue.
@@ -618,7 +616,7 @@ Partial Public Class ApplicationViewModel
                     RaisePropertyChanged("InvoiceTransID_Visible")
                     ' The lookup-selection property is notified as well, so the combo shows
                     ' the entry that matches the new InvoiceTransID.
-                    RaisePropertyChanged("InvoiceTransID_InvoiceTransIDLK")
+                    RaisePropertyChanged("InvoiceTransID_DLInvoiceLK")
                 End If
                 ItemModel.MarkAsModified()
                 If Attached Then ParentCollection.Modified = True

@@ -20,9 +20,9 @@ Partial Public Class AuditionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                  Return False
             Else
-                ' With no discount code loaded, ?. yields Nothing, which comes back as False. An
+                ' With no discount code loaded, ?. yields Nothing, which is replaced by False. An
                 ' unloaded code therefore reads the same as one that is not archived.
-                Return Me.DiscountCodeID_DiscountCodeLK?.Archive
+                Return If(Me.DiscountCodeID_DiscountCodeLK?.Archive, False)
             End If
         End Get
     End Property
@@ -47,6 +47,7 @@ Partial Public Class AuditionApplicantViewModel
                     End If
                 End If
                 '...else we need to reload the lookup
+                m_InvoiceTransID_DLInvoiceLK = Nothing
                 Task.Run(Async Function()
                              Await EnsureInvoiceTransID_DLInvoiceLKLoadedAsync()
                          End Function)

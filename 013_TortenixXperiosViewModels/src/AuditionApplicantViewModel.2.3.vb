@@ -46,12 +46,12 @@ Partial Public Class AuditionApplicantViewModel
 			If Me.ItemModel IsNot Nothing Then
 				Dim oldValue = Me.ItemModel.Booker
 				' The extra names raised here refresh bindings to Booker_Visible and
-				' Booker_BookerLK. They are raised only when the value actually changed, and
+				' Booker_ContactLK. They are raised only when the value actually changed, and
 				' each string must match its property name exactly.
 				If ChangePropertyValue(Me.ItemModel.Booker, value, "Booker") Then
 					Me.RaisePropertyChanged("Booker")
 					Me.RaisePropertyChanged("Booker_Visible")
-					Me.RaisePropertyChanged("Booker_BookerLK")
+					Me.RaisePropertyChanged("Booker_ContactLK")
 				End If
 				' This runs even when ChangePropertyValue reports no change. Assigning the
 				' current value still marks the item, this view model and, when attached, the
@@ -166,7 +166,7 @@ Partial Public Class AuditionApplicantViewModel
 				If ChangePropertyValue(Me.ItemModel.Bursary1, value, "Bursary1") Then
 					Me.RaisePropertyChanged("Bursary1")
 					Me.RaisePropertyChanged("Bursary1_Visible")
-					Me.RaisePropertyChanged("Bursary1_Bursary1LK")
+					Me.RaisePropertyChanged("Bursary1_BursaryLK")
 				End If
 				Me.ItemModel.MarkAsModified()
 				If Me.Attached Then
@@ -375,7 +375,7 @@ Partial Public Class AuditionApplicantViewModel
 				If ChangePropertyValue(Me.ItemModel.Bursary2, value, "Bursary2") Then
 					Me.RaisePropertyChanged("Bursary2")
 					Me.RaisePropertyChanged("Bursary2_Visible")
-					Me.RaisePropertyChanged("Bursary2_Bursary2LK")
+					Me.RaisePropertyChanged("Bursary2_BursaryLK")
 				End If
 				Me.ItemModel.MarkAsModified()
 				If Me.Attached Then

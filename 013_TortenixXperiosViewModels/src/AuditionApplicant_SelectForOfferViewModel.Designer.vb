@@ -569,8 +569,6 @@ Public Class AuditionApplicant_SelectForOfferViewModel
             Dim PreviousValue = Me.Debtor.HasValue
             If value = False Then
                 Me.Debtor = Nothing
-            Else
-                Me.Debtor = Nothing
             End If
             Me.RaisePropertyChanged("Debtor_IsChecked")
             Me.RaisePropertyChanged("Debtor_Visible")
@@ -859,8 +857,6 @@ Public Class AuditionApplicant_SelectForOfferViewModel
             Dim PreviousValue = Me.DiscountCodeID.HasValue
             If value = False Then
                 Me.DiscountCodeID = Nothing
-            Else
-                Me.DiscountCodeID = Nothing
             End If
             Me.RaisePropertyChanged("DiscountCodeID_IsChecked")
             Me.RaisePropertyChanged("DiscountCodeID_Visible")
@@ -1022,6 +1018,9 @@ Public Class AuditionApplicant_SelectForOfferViewModel
         End Get
         Set(ByVal value As Boolean)
             Dim PreviousValue As Boolean = Me.DiscountCodeValue.HasValue
+            If value = False Then
+                Me.DiscountCodeValue = Nothing
+            End If
             Me.RaisePropertyChanged("DiscountCodeValue_IsChecked")
             Me.RaisePropertyChanged("DiscountCodeValue_Visible")
             Me.PropertyModified("DiscountCodeValue_IsChecked", PreviousValue, True)

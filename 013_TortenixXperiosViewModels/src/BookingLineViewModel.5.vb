@@ -39,7 +39,7 @@ Partial Public Class BookingLineViewModel
                 ' In Edit mode ExamCentre_Visible depends on whether ExamCentre has a value,
                 ' so it is re-raised whenever ExamCentre changes.
                 Me.RaisePropertyChanged("ExamCentre_Visible")
-                Me.RaisePropertyChanged("ExamCentre_ExamCentreLK")
+                Me.RaisePropertyChanged("ExamCentre_ExamBoardCentreLK")
             End If
             ' This runs whether or not ChangePropertyValue reported a change. Writing the
             ' current value again still marks the model, the parent collection and this line
@@ -198,8 +198,6 @@ Partial Public Class BookingLineViewModel
             ' The ticked state before this write, recorded under the IsChecked name.
             Dim before As Boolean = Me.ExamSessionGrade.HasValue
             If value = False Then
-                Me.ExamSessionGrade = Nothing
-            Else
                 Me.ExamSessionGrade = Nothing
             End If
             Me.RaisePropertyChanged("ExamSessionGrade_IsChecked")
@@ -968,8 +966,6 @@ Partial Public Class BookingLineViewModel
             ' change.
             Dim before As Boolean = Me.LedgerCode.HasValue
             If value = False Then
-                Me.LedgerCode = Nothing
-            Else
                 Me.LedgerCode = Nothing
             End If
             Me.RaisePropertyChanged("LedgerCode_IsChecked")

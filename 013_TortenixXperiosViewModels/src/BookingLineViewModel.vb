@@ -424,8 +424,6 @@ Partial Public Class BookingLineViewModel
 
 			If value = False Then
 				ActivityID = Nothing
-			Else
-				ActivityID = Nothing
 			End If
 
 			Me.RaisePropertyChanged("ActivityID_IsChecked")
@@ -608,7 +606,7 @@ Partial Public Class BookingLineViewModel
 				If Me.ChangePropertyValue(Me.ItemModel.AdditionalInformationForm, value, "AdditionalInformationForm") = True Then
 					Me.RaisePropertyChanged("AdditionalInformationForm")
 					Me.RaisePropertyChanged("AdditionalInformationForm_Visible")
-					Me.RaisePropertyChanged("AdditionalInformationForm_AdditionalInformationFormLK")
+					Me.RaisePropertyChanged("AdditionalInformationForm_TortenixFormLK")
 				End If
 
 				Me.ItemModel.MarkAsModified()

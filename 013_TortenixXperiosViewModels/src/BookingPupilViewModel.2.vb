@@ -361,7 +361,7 @@ Partial Public Class BookingPupilViewModel
 					' In OnlyWhenData mode visibility depends on whether an ID is set, so Visible
 					' is re-raised together with the value.
 					RaisePropertyChanged("Contact2ID_Visible")
-					RaisePropertyChanged("Contact2ID_Contact2IDLK")
+					RaisePropertyChanged("Contact2ID_ContactLK")
 				End If
 				ItemModel.MarkAsModified()
 				If Attached Then
@@ -743,8 +743,6 @@ Partial Public Class BookingPupilViewModel
 		Set(value As Boolean)
 			Dim OldValue As Boolean = Contact2RelationshipType.HasValue
 			If value = False Then
-				Contact2RelationshipType = Nothing
-			Else
 				Contact2RelationshipType = Nothing
 			End If
 			RaisePropertyChanged("Contact2RelationshipType_IsChecked")

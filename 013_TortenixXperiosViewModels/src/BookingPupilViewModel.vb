@@ -638,7 +638,7 @@ Partial Public Class BookingPupilViewModel
                ' Contact1ID_Visible depends on HasValue in edit mode, so it is refreshed whenever
                ' the ID changes.
                RaisePropertyChanged("Contact1ID_Visible")
-               RaisePropertyChanged("Contact1ID_Contact1IDLK")
+               RaisePropertyChanged("Contact1ID_ContactLK")
             End If
             ItemModel.MarkAsModified()
             If Me.Attached Then
@@ -1011,7 +1011,7 @@ Partial Public Class BookingPupilViewModel
          ' Taken before the assignment below, so the modified record holds the checked state from
          ' before this set.
          Dim savedValue As Boolean = Contact1RelationshipType.HasValue
-         If Not value Then Contact1RelationshipType = Nothing Else Contact1RelationshipType = Nothing
+         If Not value Then Contact1RelationshipType = Nothing
          ' Notifies the checkbox binding on every set, whether or not the value changed.
          RaisePropertyChanged("Contact1RelationshipType_IsChecked")
          RaisePropertyChanged("Contact1RelationshipType_Visible")

@@ -41,7 +41,7 @@ Partial Public Class CommunicationsViewModel
             ' Confirmation is only asked for list sends using more than one credit, so a single
             ' message goes out without a prompt.
             If MessageCredits > 1 AndAlso RecipientMode = RecipientModeEnum.List Then
-                Okay = Question(XperiosLanguage.GetLanguageString("SendMessage_Label", "SendAsync Message(s)?"),
+                Okay = Question(XperiosLanguage.GetLanguageString("SendMessage_Label", "Send Message(s)?"),
                                       XperiosLanguage.GetLanguageString("SendingThese_Label", "Sending this/these will use") & " " & MessageCredits.ToString & "/" & RemainingMessageCredits.ToString & " " &
                                       XperiosLanguage.GetLanguageString("RemainingCredits_Label", "of your remaining message credits"))
             End If
@@ -68,6 +68,7 @@ Partial Public Class CommunicationsViewModel
                     ' item and are listed by name instead.
                     If r.Mobile <> "" Then
                         Dim subVals As String = ""
+                        Dim isFirstValue As Boolean = True
                         If UsedPropertyNames IsNot Nothing Then
 
                             Using vContactProxy As New ContactProxy
@@ -83,8 +84,9 @@ Partial Public Class CommunicationsViewModel
                                         ' Values are joined with "|" in the order of
                                         ' UsedPropertyNames, so "Ann" then "Smith" gives
                                         ' "Ann|Smith".
-                                        If subVals = "" Then
+                                        If isFirstValue Then
                                             subVals = userPropertyValue
+                                            isFirstValue = False
                                         Else
                                             subVals = subVals & "|" & userPropertyValue
                                         End If
