@@ -142,7 +142,6 @@ Partial Public Class ApplicationLineViewModel
         End Get
         Set(value As Boolean)
             Dim originalValue = SchoolID.HasValue
-            ' Unticking assigns Nothing to SchoolID; ticking keeps the value it holds.
             If value = False Then
                 SchoolID = Nothing
             End If

@@ -118,8 +118,6 @@ Public Class Application_CheckForDuplicateApplicationViewModel
                 Dim OldValue As Integer = ItemModel.Result
                 If Not ChangePropertyValue(ItemModel.Result, Value, "Result") Then Return
                 RaisePropertyChanged("Result")
-                ' This runs only when ChangePropertyValue reported a change, so assigning the
-                ' same value leaves the item unmodified.
                 ItemModel.MarkAsModified()
                 ' Only attached items mark their parent collection as modified.
                 If Attached Then

@@ -435,7 +435,6 @@ Partial Public Class AuditionApplicantTimeSlotViewModel
     Public ReadOnly Property AuditionTimeSlot_AvailableSpaces() As Byte
         Get
             If Bootstrapper.IsDesignMode Then Return CByte(1)
-            ' Without a loaded slot lookup, Nothing is replaced by 0, so the getter does not throw.
             Return If(AuditionTimeSlot_AuditionTimeSlotLK?.AvailableSpaces, 0)
         End Get
 

@@ -264,8 +264,7 @@ Partial Public Class AuditionApplicantViewModel
         End Get
         Set(value As Guid)
             If ItemModel IsNot Nothing Then
-                ' As in the getter, the old value is read before the new one is written, and an
-                ' empty Audition on the model reads as Guid.Empty.
+                ' As in the getter, an empty Audition reads as Guid.Empty.
                 Dim oldValue As Guid = ItemModel.Audition.GetValueOrDefault()
                 ' The incoming value is a non-nullable Guid, so this setter can change the model's
                 ' Audition but can never clear it back to empty.

@@ -369,7 +369,6 @@ Partial Public Class AuditionGenreViewModel
     Public ReadOnly Property Genre_Position As Integer
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            ' With no lookup entry, 0 is returned.
             Return If(Me.Genre_GenreLK?.Position, 0)
         End Get
     End Property

@@ -2972,7 +2972,7 @@ Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
             LookupsLoaded = True
         Else
             ' On failure the stored list is empty rather than Nothing, so a later Count on it
-            ' reads 0 instead of throwing. LookupsLoaded stays unset, so a later call retries.
+            ' reads 0 instead of throwing.
             Me.RequestConnectionLK = New List(Of LKRequestConnectionViewModel)
         End If
         ' Raised whether the fetch succeeded or failed, so bound lists refresh in both cases.
