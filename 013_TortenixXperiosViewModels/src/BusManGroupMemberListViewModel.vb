@@ -287,18 +287,15 @@ Public Class BusManGroupMemberListViewModel
         End Set
     End Property
 
-    Private m_FilterLoadTask As Task
-    ' Runs filter loads one after another on the calling context, so each starts after the
-    ' previous one has finished. Exceptions are raised on the calling context.
+    Private ReadOnly m_FilterLoadLock As New System.Threading.SemaphoreSlim(1, 1)
+    ' Runs filter loads one after another on the calling context. Exceptions are raised on the
+    ' calling context.
     Private Async Sub QueueFilterLoad()
-        Dim previous As Task = Me.m_FilterLoadTask
-        Dim current As New TaskCompletionSource(Of Boolean)
-        Me.m_FilterLoadTask = current.Task
+        Await Me.m_FilterLoadLock.WaitAsync()
         Try
-            If previous IsNot Nothing Then Await previous
             Await Me.SetFilterAsync()
         Finally
-            current.SetResult(True)
+            Me.m_FilterLoadLock.Release()
         End Try
     End Sub
 

@@ -178,18 +178,15 @@ Public Class BusManHireListViewModel
 
     Private m_SelectedFilter As KeyValuePair(Of String, String)
 
-    Private m_FilterLoadTask As Task
-    ' Runs filter loads one after another on the calling context, so each starts after the
-    ' previous one has finished and the rows of two statuses are never mixed.
+    Private ReadOnly m_FilterLoadLock As New System.Threading.SemaphoreSlim(1, 1)
+    ' Runs filter loads one after another on the calling context, so the rows of two statuses
+    ' are never mixed.
     Private Async Sub ApplyFilter()
-        Dim previous As Task = m_FilterLoadTask
-        Dim current As New TaskCompletionSource(Of Boolean)
-        m_FilterLoadTask = current.Task
+        Await m_FilterLoadLock.WaitAsync()
         Try
-            If previous IsNot Nothing Then Await previous
             Await SetFilterAsync()
         Finally
-            current.SetResult(True)
+            m_FilterLoadLock.Release()
         End Try
     End Sub
 
