@@ -7,7 +7,7 @@ Public Class BusManTeacherPayApprovalViewModel
 
 #Region "Declarations"
     Private LoadingItems As Boolean
-    Private AcceptedPayClaims As New System.Collections.Generic.HashSet(Of TeacherPayClaim_SelectPayClaimApprovalsViewModel)
+    Private AcceptedPayClaims As New HashSet(Of TeacherPayClaim_SelectPayClaimApprovalsViewModel)
 #End Region
 
 #Region "Properties"

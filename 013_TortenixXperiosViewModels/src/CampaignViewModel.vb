@@ -372,7 +372,7 @@ Public Class CampaignViewModel
 							  Where(Function(Item) Item.ID = Me.Campaign).
 							  FirstOrDefault
 				Dim LKModel = LKViewModel?.LKCampaignModel
-				If LKViewModel IsNot Nothing Then LKCampaignViewModelCollection.VMLK.Remove(LKViewModel)
+				LKCampaignViewModelCollection.VMLK.Remove(LKViewModel)
 				' After the removal, the current item is cleared when no filtered entries
 				' remain. Otherwise the selection is reset to -1.
 				If LKCampaignViewModelCollection.VMFilteredLK.Count = 0 Then

@@ -118,10 +118,8 @@ Partial Public Class CentreViewModel
                 VMDelete = (From VMItem In LKCentreViewModelCollection.VMLK
                             Where VMItem.ID = CentreID).FirstOrDefault
 
-                If VMDelete IsNot Nothing Then
-                    Dim LKCentre = VMDelete.LKCentreModel
-                    LKCentreViewModelCollection.VMLK.Remove(VMDelete)
-                End If
+                Dim LKCentre = VMDelete?.LKCentreModel
+                LKCentreViewModelCollection.VMLK.Remove(VMDelete)
 
                 'Check if any items left in the collection (after the filter)
                 If LKCentreViewModelCollection.VMFilteredLK.Count = 0 Then

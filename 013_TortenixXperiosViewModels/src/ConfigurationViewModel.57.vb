@@ -89,9 +89,7 @@ Partial Public Class ConfigurationViewModel
 
             ' Replaced with the saved model so that the API cache refresh below uses this
             ' customer's ID.
-            If lServerReply.Success Then
-                XperiosViewModel.CurrentCustomerModel = CustomerViewModel.ItemModel
-            End If
+            If lServerReply.Success Then XperiosViewModel.CurrentCustomerModel = CustomerViewModel.ItemModel
         End If
 
         If lServerReply.Success Then

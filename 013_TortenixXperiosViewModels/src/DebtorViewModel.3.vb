@@ -516,7 +516,7 @@ Partial Public Class DebtorViewModel
                     ' constructor only creates it when IncludeContact is True and the
                     ' parameterless constructor never does; a missing ContactViewModel or
                     ' ContactName is turned into an empty string.
-                    tmpStr = If(ContactViewModel Is Nothing OrElse ContactViewModel.ContactName Is Nothing, "", ContactViewModel.ContactName)
+                    tmpStr = If(ContactViewModel?.ContactName, "")
                     ' Only a newly added item gets this placeholder; an existing item with no
                     ' contact name shows an empty name.
                     If tmpStr = "" AndAlso ItemModel IsNot Nothing AndAlso ItemModel.IsAdded() Then
