@@ -44,9 +44,7 @@ Partial Public Class AuditionApplicantItemViewModelCollection
 
         ' Added, modified and deleted items selected by the action mask go into this batch,
         ' so the whole server block below runs only if at least one such item exists.
-        Dim msg = Me.VmList.Where(Function(x) (CBool((CInt(ObjectStateAction) And CInt(ObjectStateActionEnum.Added)) <> 0) AndAlso x.ItemModelBase.ObjectState = ObjectStateEnum.Added) OrElse
-                                                (CBool((CInt(ObjectStateAction) And CInt(ObjectStateActionEnum.Modified)) <> 0 AndAlso x.ItemModelBase.ObjectState = ObjectStateEnum.Modified)) OrElse
-                                                (CBool((CInt(ObjectStateAction) And CInt(ObjectStateActionEnum.Deleted)) <> 0) AndAlso x.ItemModelBase.ObjectState = ObjectStateEnum.Deleted)
+        Dim msg = Me.VmList.Where(Function(x) x.ItemModelBase.IsUpdateRequired(ObjectStateAction)
         ).Select(Function(AuditionApplicantItemViewModel) AuditionApplicantItemViewModel.ItemModel).ToList
 
         If msg.Count > 0 Then
