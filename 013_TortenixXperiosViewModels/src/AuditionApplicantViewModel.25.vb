@@ -79,14 +79,14 @@ Partial Public Class AuditionApplicantViewModel
         Return oresponseProducLine.ToServerReplyContext
       Else
         For Each oNewLKModel As LKAuditionApplicantItemModel In oresponseProducLine.ModelList
-          Dim oModel As New AuditionApplicantItemViewModel(Me.AuditionApplicantItemViewModelCollection, Me.AuditionApplicantItemViewModelCollection IsNot Nothing, Nothing, New LKAuditionApplicantItemViewModel With {.LKAuditionApplicantItemModel = oNewLKModel}, True)
+          Dim oModel As New AuditionApplicantItemViewModel(Me.AuditionApplicantItemViewModelCollection, True, Nothing, New LKAuditionApplicantItemViewModel With {.LKAuditionApplicantItemModel = oNewLKModel}, True)
         Next
       End If
       ' This is reached only on success because a failure returns earlier, so a later call
       ' retries the load.
       Me.AuditionItemsLoaded = True
       ' Selects the first record after the list is filled.
-      Me.AuditionApplicantItemViewModelCollection?.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.First)
+      Me.AuditionApplicantItemViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.First)
     End If
 
     Return New ServerReplyContext
