@@ -106,7 +106,7 @@ Public Class BookerViewModel
             ' (Nothing treated as empty), then "Adding New Record" for an added record only.
             If ReturnValue = "" Then
                 If LKViewModel Is Nothing Then
-                    ReturnValue = If(ContactViewModel Is Nothing OrElse ContactViewModel.ContactName Is Nothing, "", ContactViewModel.ContactName)
+                    ReturnValue = If(ContactViewModel?.ContactName, "")
                     If ReturnValue = "" Then
                         If ItemModel IsNot Nothing AndAlso ItemModel.IsAdded Then
                             ReturnValue = "Adding New Record"
