@@ -200,7 +200,7 @@ Partial Public Class CommunicationsViewModel
                         .Recipient = nItm.Recipient,
                         .SubstitutionValues = nItm.SubstitutionValues,
                         .FromUserName = $"{XperiosViewModel.CurrentUserModel.ContactModel.FirstName} {XperiosViewModel.CurrentUserModel.ContactModel.LastName}",
-                        .EmailTemplateType = If(SelectedTemplate IsNot Nothing, CInt(SelectedTemplate.TemplateType), 999999),
+                        .EmailTemplateType = J_model.EmailTemplateType,
                         .SubstitutionTags = SubstitutionTags
                         }
 
