@@ -127,8 +127,7 @@ Partial Public Class ConfigurationViewModel
                 Using DP As New ConnectionManagerProxy
                     'Refresh
                     Dim SRC = Await DP.RefeshAPICache(XperiosViewModel.CurrentCustomerModel.CustomerID)
-                    If Not SRC.Success Then Return New CommandReplyContext("Refresh Keys", SRC.ErrorContext)
-                    If SRC.Success Then DisplayMessage("Refresh Keys", "Api Keys have been Refreshed")
+                    If SRC.Success Then DisplayMessage("Refresh Keys", "Api Keys have been Refreshed") Else Return New CommandReplyContext("Refresh Keys", SRC.ErrorContext)
 
                 End Using
 
