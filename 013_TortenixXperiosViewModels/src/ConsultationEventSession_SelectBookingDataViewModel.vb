@@ -1130,7 +1130,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
                 Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
                     If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ViewOnly Then
                         'this is the test for visibility, if the property is empty and in view only mode then return false
-                        If SessionNo = 0 Then Return False
+                        If SessionNo.GetValueOrDefault() = 0 Then Return False
                     End If
                 Case Else
                     Return False
