@@ -1119,7 +1119,7 @@ Public Class ConsultationEventSession_SelectByDebtorViewModel
 						Return True
 					Case TortenixCoreEnums.CheckVisibilityEnum.UseDefaultSettings
 						If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnlyView Then
-							If Me.SessionNo = 0 Then Return False Else Return True
+							If Me.SessionNo.GetValueOrDefault() = 0 Then Return False Else Return True
 						Else
 							Return True
 						End If
