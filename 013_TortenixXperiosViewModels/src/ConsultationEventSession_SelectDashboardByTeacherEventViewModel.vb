@@ -335,8 +335,8 @@ Partial Public Class ConsultationEventSession_SelectDashboardByTeacherEventViewM
 
     Public ReadOnly Property EventFromDate_ToolTip As String
         Get
-            Dim ToolTip As String = UserDefinedToolTip("FromDate")
-            If ToolTip = "" Then ToolTip = "Enter FromDate"
+            Dim ToolTip As String = UserDefinedToolTip("EventFromDate")
+            If ToolTip = "" Then ToolTip = "Enter EventFromDate"
             Return ToolTip
         End Get
     End Property
@@ -412,8 +412,8 @@ Partial Public Class ConsultationEventSession_SelectDashboardByTeacherEventViewM
 
     Public ReadOnly Property EventToDate_ToolTip As String
         Get
-            Dim ToolTip As String = UserDefinedToolTip("ToDate")
-            If ToolTip = "" Then ToolTip = "Enter ToDate"
+            Dim ToolTip As String = UserDefinedToolTip("EventToDate")
+            If ToolTip = "" Then ToolTip = "Enter EventToDate"
             Return ToolTip
         End Get
     End Property
