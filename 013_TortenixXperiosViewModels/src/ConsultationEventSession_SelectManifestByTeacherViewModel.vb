@@ -432,10 +432,6 @@ Public Class ConsultationEventSession_SelectManifestByTeacherViewModel
 
                 ConsultationEventSession = Nothing
 
-            Else
-
-                ConsultationEventSession = Nothing
-
             End If
 
             RaisePropertyChanged("ConsultationEventSession_IsChecked")
