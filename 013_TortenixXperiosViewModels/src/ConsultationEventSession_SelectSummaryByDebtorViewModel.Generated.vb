@@ -1144,7 +1144,7 @@ Public Class ConsultationEventSession_SelectSummaryByDebtorViewModel
           Return True
         Case CheckVisibilityEnum.IfNotBlank
           If Me.ViewMode = ViewModeEnum.ReadOnly Then
-            If SessionNo.Equals(0) Then Return False
+            If SessionNo.HasValue = False OrElse SessionNo.Equals(0) Then Return False
           End If
           Return True
         Case Else
