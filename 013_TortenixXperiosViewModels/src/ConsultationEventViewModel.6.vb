@@ -193,7 +193,8 @@ Partial Public Class ConsultationEventViewModel
 
             Dim lkcvm As LKConsultationEventViewModel = Nothing
 
-            If LKConsultationEventViewModelCollection IsNot Nothing Then 'remove from the lk viewmodel collection..
+            If LKConsultationEventViewModelCollection IsNot Nothing AndAlso
+               LKConsultationEventViewModelCollection.VMLK IsNot Nothing Then 'remove from the lk viewmodel collection..
 
                 lkcvm = (From lkvm As LKConsultationEventViewModel In LKConsultationEventViewModelCollection.VMLK
                             Where
