@@ -169,6 +169,9 @@ Partial Public Class ConsultationEventViewModel
         ' observation loop will remove it from its collection and
         ' dispatch a notification event automatically
         Dim rc As ServerReplyContext = Await Me.EnsureItemLoadedAsync
+        If Not rc.Success Then
+          Return rc.ToCommandReplyContext(True)
+        End If
 
         Me.ConsultationEventServiceTypeViewModelCollection.DeleteCurrent()
         ' The record is marked as changed so the removal counts as an unsaved edit.
