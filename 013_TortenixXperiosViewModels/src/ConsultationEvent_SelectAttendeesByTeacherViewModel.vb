@@ -402,6 +402,7 @@ Public Class ConsultationEvent_SelectAttendeesByTeacherViewModel
         If changed Then
           RaisePropertyChanged("FromDate")
           RaisePropertyChanged("FromDate_Formatted")
+          RaisePropertyChanged("FromDate_Visible")
         End If
 
         ItemModel.MarkAsModified()
@@ -733,6 +734,7 @@ Public Class ConsultationEvent_SelectAttendeesByTeacherViewModel
         If changed Then
           RaisePropertyChanged("ToDate")
           RaisePropertyChanged("ToDate_Formatted")
+          RaisePropertyChanged("ToDate_Visible")
         End If
 
         ItemModel.MarkAsModified()
