@@ -891,8 +891,6 @@ Inherits ListItemBaseViewModel
             Dim SavedValue As Boolean = (TeacherID IsNot Nothing)
             If value = False Then
                 TeacherID = Nothing
-            Else
-                TeacherID = Nothing
             End If
             ' Both notifications and the history entry are raised on every assignment, whether or
             ' not TeacherID actually changed.
