@@ -795,7 +795,7 @@ Partial Public Class ContactActivityItemViewModel
                 ' format.
                 Return CDate("01-Jan-2000")
             Else
-                Return Me.ContactID_ContactLK?.CreatedDate
+                Return If(Me.ContactID_ContactLK?.CreatedDate, CDate(Nothing))
             End If
         End Get
     End Property
@@ -924,7 +924,7 @@ Partial Public Class ContactActivityItemViewModel
                 ' that sample is also hidden by the _Visible rule.
                 Return 0
             Else
-                Return Me.ContactID_ContactLK?.ContactCategory
+                Return If(Me.ContactID_ContactLK?.ContactCategory, 0)
             End If
         End Get
     End Property
