@@ -545,8 +545,6 @@ Partial Public Class ContactActivityItemViewModel
             Dim m = LinkID.HasValue
             If value = False Then
                 LinkID = Nothing
-            Else
-                LinkID = Nothing
             End If
             RaisePropertyChanged("LinkID_IsChecked")
             RaisePropertyChanged("LinkID_Visible")
