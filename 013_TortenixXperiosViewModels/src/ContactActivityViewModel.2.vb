@@ -257,9 +257,6 @@ Partial Public Class ContactActivityViewModel
 			If Not value Then
 				Dim tmp1 As Guid?
 				EmailTemplate = tmp1
-			Else
-				Dim tmp1 As Guid?
-				EmailTemplate = tmp1
 			End If
 			RaisePropertyChanged("EmailTemplate_IsChecked")
 			RaisePropertyChanged("EmailTemplate_Visible")
@@ -951,9 +948,6 @@ Partial Public Class ContactActivityViewModel
 		Set(value As Boolean)
 			Dim oldVal = SecureMessageSenderID.HasValue
 			If Not value Then
-				Dim tmp1 As Guid?
-				SecureMessageSenderID = tmp1
-			Else
 				Dim tmp1 As Guid?
 				SecureMessageSenderID = tmp1
 			End If
