@@ -96,19 +96,15 @@ Partial Public Class ContactAssociationViewModel
                 ' receives the text that was there before this assignment.
                 Dim Changed = ChangePropertyValue(ItemModel.Tags, Value, "Tags")
 
-                ' Only a real change raises the Tags notification. The modified flags below do
-                ' not depend on it.
+                ' Only a real change raises the Tags notification and flags the item, and the
+                ' collection if attached, as modified.
                 If Changed Then
                     RaisePropertyChanged("Tags")
+                    ItemModel.MarkAsModified()
+                    If Attached Then ParentCollection.Modified = True 'Flag the collection itself as being modified, so that it can be re-saved on close.
+                    Me.Modified = True
+                    PropertyModified("Tags", OldValue)
                 End If
-
-                ' These marks run whenever a non-null value reaches an existing model, even
-                ' when Changed is False. Assigning the same text again still flags the item,
-                ' and the collection if attached, as modified.
-                ItemModel.MarkAsModified()
-                If Attached Then ParentCollection.Modified = True 'Flag the collection itself as being modified, so that it can be re-saved on close.
-                Me.Modified = True
-                PropertyModified("Tags", OldValue)
 
             End If
         End Set
