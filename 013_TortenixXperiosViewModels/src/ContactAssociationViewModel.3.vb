@@ -193,7 +193,7 @@ Partial Public Class ContactAssociationViewModel
                 Return CDate("01-Jan-2000")
             End If
 
-            Return ChildContactID_ContactLK?.CreatedDate
+            Return (ChildContactID_ContactLK?.CreatedDate).GetValueOrDefault()
         End Get
     End Property
 
@@ -339,7 +339,7 @@ Partial Public Class ContactAssociationViewModel
                 Return 0
             End If
 
-            Return ChildContactID_ContactLK?.ContactCategory
+            Return (ChildContactID_ContactLK?.ContactCategory).GetValueOrDefault()
 
         End Get
     End Property
@@ -839,7 +839,7 @@ Partial Public Class ContactAssociationViewModel
                 Return CSng(1)
             End If
 
-            Return ChildContactID_ContactLK?.Longitude
+            Return (ChildContactID_ContactLK?.Longitude).GetValueOrDefault()
         End Get
     End Property
 
@@ -973,7 +973,7 @@ Partial Public Class ContactAssociationViewModel
                 Return False
             End If
 
-            Return ChildContactID_ContactLK?.BlockAllCommunication
+            Return (ChildContactID_ContactLK?.BlockAllCommunication).GetValueOrDefault()
         End Get
     End Property
 
