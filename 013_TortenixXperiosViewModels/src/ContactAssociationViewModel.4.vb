@@ -114,7 +114,7 @@ Partial Public Class ContactAssociationViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ChildContactID_ContactLK?.UserArchive
+                Return If(Me.ChildContactID_ContactLK?.UserArchive, False)
             End If
         End Get
     End Property
@@ -558,7 +558,7 @@ Partial Public Class ContactAssociationViewModel
                 ' rule.
                 Return 1
             Else
-                Return Me.ChildContactID_ContactLK?.CustomerNo
+                Return If(Me.ChildContactID_ContactLK?.CustomerNo, 0)
             End If
         End Get
     End Property
