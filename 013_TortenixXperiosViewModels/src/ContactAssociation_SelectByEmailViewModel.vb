@@ -90,6 +90,11 @@ Public Class ContactAssociation_SelectByEmailViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.WhenEmpty
 					Dim X = Me.ViewMode
+					If (X = TortenixCoreEnums.ViewModeEnum.ReadOnlyActive) Then
+						If (ContactAssociation = Guid.Empty) Then
+							Return False
+						End If
+					End If
 					Return True
 			End Select
 			Return False
@@ -554,8 +559,6 @@ Public Class ContactAssociation_SelectByEmailViewModel
 		Set(value As Boolean)
 			Dim PreviousValue = Me.ZendevioID.HasValue
 			If (value = False) Then
-				Me.ZendevioID = New Nullable(Of Guid)
-			Else
 				Me.ZendevioID = New Nullable(Of Guid)
 			End If
 			RaisePropertyChanged("ZendevioID_IsChecked")
