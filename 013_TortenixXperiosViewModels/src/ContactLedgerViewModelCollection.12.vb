@@ -81,7 +81,7 @@ Partial Public Class ContactLedgerViewModelCollection
                 Dim ts = LastPaymentDate - ProposedStartDate
                 ' CInt rounds halves to even, and a month is taken as 30 days. Example: 150
                 ' days gives 5 payments, 45 days gives 2, and 75 days also gives 2.
-                NoOfPayments = CInt(ts.TotalDays / 30)
+                NoOfPayments = Math.Max(0, CInt(ts.TotalDays / 30))
 
                 ' Math.Round can leave a few pennies either way. Example: 100.00 over 3 gives
                 ' 33.33 per month and leaves 0.01 for the remainder check. If the instalment
@@ -233,7 +233,7 @@ Partial Public Class ContactLedgerViewModelCollection
                             NewValueAvailable = 0
                         End If
 
-                        StartDate = (From x In PaymentScheduleViewModel.AcademicYearTermLK Where x.AllocationClosed = False).FirstOrDefault.FromDate
+                        StartDate = If((From x In PaymentScheduleViewModel.AcademicYearTermLK Where x.AllocationClosed = False AndAlso x.TermNo >= CurrentTerm Order By x.TermNo).FirstOrDefault?.FromDate, LastPaymentDate)
                         If StartDate > LastPaymentDate Then StartDate = LastPaymentDate
 
                         vm.DueDate = StartDate
@@ -274,7 +274,7 @@ Partial Public Class ContactLedgerViewModelCollection
                     If Cnt = 1 Then      'Y would we want to do that eh?
                         StartDate = Date.Now.AddDays(4)
                     Else
-                        StartDate = (From x In PaymentScheduleViewModel.AcademicYearTermLK Where x.AllocationClosed = False).FirstOrDefault.FromDate
+                        StartDate = If((From x In PaymentScheduleViewModel.AcademicYearTermLK Where x.AllocationClosed = False AndAlso x.TermNo >= CurrentTerm Order By x.TermNo).FirstOrDefault?.FromDate, LastPaymentDate)
                     End If
 
                     ipm.DueDate = StartDate
