@@ -40,7 +40,7 @@ Partial Public Class ContactLedgerViewModelCollection
 
                 ' String.Format without a provider uses the current culture, so the month
                 ' abbreviation follows it. The yy part gives a two-digit year, e.g. 15-Apr-24.
-                Return String.Format("{0:dd-MMM-yy}", LastDate)
+                Return If(LastDate = Date.MinValue, "", String.Format("{0:dd-MMM-yy}", LastDate))
             Else
                 ' Without loaded invoices only the stored date is used, and the result is an
                 ' empty string when the debtor has none.
