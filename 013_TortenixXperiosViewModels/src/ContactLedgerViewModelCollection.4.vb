@@ -204,9 +204,9 @@ Partial Public Class ContactLedgerViewModelCollection
             _debtorname = _tcvm.Debtor_DisplayName
         Else
             _selctvm = CurrentListViewModel
-            ' The debtor name comes from the first invoice, so InvoiceList must not be empty; an
-            ' empty list leaves Nothing here and the member access throws.
-            _debtorname = CType(InvoiceList.FirstOrDefault, DLInvoiceViewModel).Debtor_DisplayName
+            ' The debtor name comes from the first invoice; an empty InvoiceList leaves the name
+            ' empty.
+            _debtorname = If(CType(InvoiceList.FirstOrDefault, DLInvoiceViewModel)?.Debtor_DisplayName, "")
         End If
 
         'Set up initial object
