@@ -234,6 +234,8 @@ Partial Public Class ContactLedgerViewModelCollection
         ' LKDLAdjustmentViewModel. Its last argument is True, where the lookups pass False.
         VmList.Add(New DLAdjustmentViewModel(Me, True, Nothing, New LKDLAdjustmentViewModel, True))
 
+        Return New ServerReplyContext
+
     End Function
 
     Public Async Function PostDLAdjustmentAsync(ByVal DLAdjustmentViewModel As DLAdjustmentViewModel) As Task(Of ServerReplyContext)
