@@ -426,9 +426,7 @@ Partial Public Class ContactLedgerViewModelCollection
         End Get
         Set(value As Boolean)
             If ChangePropertyValue(m_AllTransactionsForContactLoaded, value, "") Then
-                ' The name announced here differs from the property name, so bindings on
-                ' AllTransactionsForDebtorLoaded are not told of the change.
-                RaisePropertyChanged("AllTransactionsForContactLoaded")
+                RaisePropertyChanged("AllTransactionsForDebtorLoaded")
             End If
         End Set
     End Property
@@ -779,20 +777,21 @@ Partial Public Class ContactLedgerViewModelCollection
         Get
             If DebtorInvoicesLoaded Then
                 ' The 1-Jan-1900 floor is the starting point for the running maximum. With no
-                ' invoices the loop never runs and the getter returns that floor formatted,
-                ' "01-Jan-00", not an empty string. The literal goes through VB's string-to-Date
-                ' conversion, so it depends on the current culture accepting that pattern.
+                ' invoices the loop never runs and the getter returns an empty string. The literal
+                ' goes through VB's string-to-Date conversion, so it depends on the current culture
+                ' accepting that pattern.
                 Dim currentDate As Date = "01-Jan-1900"
-                ' InvoiceList does not skip deleted items, so a deleted invoice's TransDate can
-                ' still be the latest date found here.
+                Dim invoiceFound As Boolean = False
+                ' InvoiceList does not skip deleted items, so they are skipped here.
                 For Each item In InvoiceList
-                    If item.TransDate > currentDate Then
+                    If Not item.IsDeleted() AndAlso item.TransDate > currentDate Then
                         currentDate = item.TransDate
+                        invoiceFound = True
                     End If
                 Next
                 ' "MMM" takes its month abbreviation from the current culture. A TransDate of 3
                 ' March 2024 gives "03-Mar-24" under English cultures.
-                Return String.Format("{0:dd-MMM-yy}", currentDate)
+                Return If(invoiceFound, String.Format("{0:dd-MMM-yy}", currentDate), "")
             Else
                 ' Before the invoices are loaded, the date stored on the debtor is used instead.
                 ' This branch needs DebtorViewModel to resolve to an instance, and it yields ""
