@@ -124,24 +124,25 @@ Partial Public Class ContactViewModel
 
 			Dim LKViewModel As LKContactViewModel = Nothing
 			If LKContactViewModelCollection IsNot Nothing Then
-				' Takes the first entry whose lookup ContactID equals this contact's, or
-				' equals the default value for its type. The match is found before anything is
-				' removed.
+				' Takes the first entry whose lookup ContactID equals this contact's. The
+				' match is found before anything is removed.
 				LKViewModel = LKContactViewModelCollection.VMLK.
-					Where(Function(X) X.LKContactModel.ContactID = Nothing OrElse X.LKContactModel.ContactID = Me.ContactID).FirstOrDefault
+					Where(Function(X) X.LKContactModel.ContactID = Me.ContactID).FirstOrDefault
 
-				Dim NewSelectedLKModel As LKContactModel = LKViewModel.LKContactModel
+				If LKViewModel IsNot Nothing Then
+					Dim NewSelectedLKModel As LKContactModel = LKViewModel.LKContactModel
 
-				' The entry is taken out of the lookup list before the delete is sent through
-				' the sync proxy.
-				LKContactViewModelCollection.VMLK.Remove(LKViewModel)
-				' The filtered count is read after the removal, so removing the last visible
-				' entry clears the selection instead of moving it.
-				If LKContactViewModelCollection.VMFilteredLK.Count = 0 Then
-					' Clear Selected....
-					Await LKContactViewModelCollection.SetCurrentLKViewModelAsync(Nothing)
-				Else
-					Await LKContactViewModelCollection.SetSelectedAsync(-1)
+					' The entry is taken out of the lookup list before the delete is sent through
+					' the sync proxy.
+					LKContactViewModelCollection.VMLK.Remove(LKViewModel)
+					' The filtered count is read after the removal, so removing the last visible
+					' entry clears the selection instead of moving it.
+					If LKContactViewModelCollection.VMFilteredLK.Count = 0 Then
+						' Clear Selected....
+						Await LKContactViewModelCollection.SetCurrentLKViewModelAsync(Nothing)
+					Else
+						Await LKContactViewModelCollection.SetSelectedAsync(-1)
+					End If
 				End If
 			End If
 
