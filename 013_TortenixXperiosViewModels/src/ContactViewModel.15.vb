@@ -8,8 +8,10 @@ Partial Public Class ContactViewModel
 
     Public Overrides Async Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
         Dim rslt As ServerReplyContext = Await Me.SaveChildVMListAsync()
+        If Not rslt.Success Then Return rslt
         If Me.UserViewModel IsNot Nothing AndAlso Me.UserViewModel.ItemModel IsNot Nothing Then
-            Await Me.UserViewModel.SaveDataAsync()
+            rslt = Await Me.UserViewModel.SaveDataAsync()
+            If Not rslt.Success Then Return rslt
             If Me.UserViewModel.InviteEmailRequired AndAlso (Me.Email <> "" Or Me.WorkEmail <> "") Then
                 Await Me.UserViewModel.SendUserInviteEmailAsync()
             End If
