@@ -332,7 +332,8 @@ Partial Public Class ContactViewModel
                 If deleteQuestion.Substring(deleteQuestion.Length - 2, 2) <> "'s" Then
                   deleteQuestion += "'s"
                 End If
-                deleteQuestion += " " + cc.ToString.Substring(15) + " details"
+                Dim ccName = cc.ToString
+                deleteQuestion += " " + If(ccName.Length > 15, ccName.Substring(15), ccName) + " details"
                 Dim reply = Await VMModel.DeleteAsync(deleteQuestion, True)
                 If reply.Success AndAlso reply.ResultInformation <> "" Then
                   ' ResultInformation must be numeric text, because CInt throws otherwise.
