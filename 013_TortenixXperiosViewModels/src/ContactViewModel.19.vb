@@ -214,7 +214,7 @@ Partial Public Class ContactViewModel
                 RaisePropertyChanged(NameOf(RepairerViewModel))
                 Return New CommandReplyContext(True)
               Case "AssociateContact"
-                Await LoadContactAssociationLookupsAsync()
+                If Not (Await LoadContactAssociationLookupsAsync()).Success Then Return New CommandReplyContext(True)
                 ContactDisplayMode = ContactDisplayModeEnum.AssociateContactMode
                 LKContactViewModelCollection = New LKContactViewModelCollection With {
                   .ShowAdditionalFilterArea = False

@@ -21,6 +21,7 @@ Partial Public Class ContactViewModel
 
         'Load lookups to ensure that associations are loaded and we can resolve the communication info...
         Await LoadContactAssociationLookupsAsync()
+        ' The collection is Nothing when the association fetch failed; that error is already shown.
 
         'Create new communication VM...
         Dim CommunicationsViewModel As New CommunicationsViewModel(Me, Me, CommunicationMode) With
@@ -102,7 +103,9 @@ Partial Public Class ContactViewModel
 
                     'Orgranisation, load all association
                     ' - might include the contact position if specific contact persons are not selected...
-                    Await ContactAssociationViewModelCollection.GetAssociationCommunicationInfoAsync(CommunicationsViewModel, CommunicationMode)
+                    If ContactAssociationViewModelCollection IsNot Nothing Then
+                        Await ContactAssociationViewModelCollection.GetAssociationCommunicationInfoAsync(CommunicationsViewModel, CommunicationMode)
+                    End If
 
                 End If
 
@@ -130,7 +133,9 @@ Partial Public Class ContactViewModel
                 Else
                     'Orgranisation, load all association
                     ' - might include the contact position if specific contact persons are not selected...
-                    Await ContactAssociationViewModelCollection.GetAssociationCommunicationInfoAsync(CommunicationsViewModel, CommunicationMode)
+                    If ContactAssociationViewModelCollection IsNot Nothing Then
+                        Await ContactAssociationViewModelCollection.GetAssociationCommunicationInfoAsync(CommunicationsViewModel, CommunicationMode)
+                    End If
                 End If
 
                 'Now use selected recipients for the SMS message...
@@ -177,6 +182,7 @@ Partial Public Class ContactViewModel
                     }
                     Dim ServerReply As ServerReplyContext = Await ContactAssociationViewModelCollection.GetParentContactLookupItemsAsync(ID)
                     If ServerReply.Success = False Then
+                        ContactAssociationViewModelCollection = Nothing
                         DisplayErrorMessage("Get Associations", ServerReply.ErrorContext)
                         Return ServerReply.ToServerReplyContext
                     End If
@@ -198,6 +204,7 @@ Partial Public Class ContactViewModel
                     }
                     Dim ServerReply As ServerReplyContext = Await ContactAssociationViewModelCollection.GetChildContactLookupItemsAsync(ID)
                     If ServerReply.Success = False Then
+                        ContactAssociationViewModelCollection = Nothing
                         DisplayErrorMessage("Get Associations", ServerReply.ErrorContext)
                         Return ServerReply.ToServerReplyContext
                     End If
@@ -241,12 +248,14 @@ Partial Public Class ContactViewModel
 
     Private Async Function LoadContactRelatedPupilLookupsAsync() As Task(Of ServerReplyContext)
 
-        ' Like the association load, this fetches only once. A new ServerReplyContext is
-        ' returned when the collection already exists or the fetch succeeds.
+        ' Like the association load, this fetches only while the collection is Nothing; a failed
+        ' fetch clears it, so the next call tries again. A new ServerReplyContext is returned when
+        ' the collection already exists or the fetch succeeds.
         If Contact_SelectRelatedPupilsViewModelCollection Is Nothing Then
             Contact_SelectRelatedPupilsViewModelCollection = New Contact_SelectRelatedPupilsViewModelCollection(Me, Me)
             Dim ServerReply As ServerReplyContext = Await Contact_SelectRelatedPupilsViewModelCollection.GetItemsLookupAsync(ID)
             If ServerReply.Success = False Then
+                Contact_SelectRelatedPupilsViewModelCollection = Nothing
                 DisplayErrorMessage("Get Related Pupils", ServerReply.ErrorContext)
                 Return ServerReply
             End If
