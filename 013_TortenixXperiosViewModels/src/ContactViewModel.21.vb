@@ -29,9 +29,10 @@ Partial Public Class ContactViewModel
                 ' error stop.
                 If zendevioReply.ErrorContext.Message.IndexOf("does not exist") >= 0 Then
                     BaseViewModel.DisplayMessage("Get Zendevio Details", "The associated Zendevio Account will be removed as it no longer exists")
-                    ' Only the ID is cleared. Execution then falls through to load
-                    ' ZendevioAccessViewModel with the current ZendevioContactModel.
+                    ' The ID and model are cleared. Execution then falls through to load
+                    ' ZendevioAccessViewModel with no ZendevioContactModel.
                     Me.ZendevioContactID = Nothing
+                    Me.ZendevioContactModel = Nothing
                 Else
                     BaseViewModel.DisplayErrorMessage("Get Zendevio Details", zendevioReply.ErrorContext.Message, True)
 
@@ -105,8 +106,11 @@ Partial Public Class ContactViewModel
 
         Using Me.ToolbarCoordinator.BeginScope
 
-            ' This reply is overwritten by the next call without being checked.
             Dim svrReply As ServerReplyContext = Await Me.DebtorViewModel.GetItemAsync(-1)
+            If svrReply.Success = False Then
+                BaseViewModel.DisplayErrorMessage("Get Debtor Details", svrReply.ErrorContext, True, Nothing)
+                Exit Function
+            End If
 
             Me.DebtorViewModel.ContactViewModel = Me
             svrReply = Await Me.DebtorViewModel.InitialiseDataloadAsync
@@ -114,7 +118,7 @@ Partial Public Class ContactViewModel
             'Set the debtor summary values
             Me.DebtorViewModel.ContactLedgerViewModelCollection.RefreshDebtorSummaryValues()
 
-            ' The debtor is flagged loaded whatever the earlier replies were, so it is never
+            ' The debtor is flagged loaded only after its record loads, so a failed load is
             ' retried.
             Me.DebtorLoaded = True
 
@@ -138,14 +142,22 @@ Partial Public Class ContactViewModel
 
             'The PupilModel  is stored against the Contact model row
             svrReply = Await Me.PupilViewModel.LKPupilViewModel.EnsureItemLoadedAsync(Me.ContactID)
+            If svrReply.Success = False Then
+                BaseViewModel.DisplayErrorMessage("Get Pupil Details", svrReply.ErrorContext, True, Nothing)
+                Exit Function
+            End If
 
             svrReply = Await Me.PupilViewModel.GetItemAsync(-1)
+            If svrReply.Success = False Then
+                BaseViewModel.DisplayErrorMessage("Get Pupil Details", svrReply.ErrorContext, True, Nothing)
+                Exit Function
+            End If
 
             Me.PupilViewModel.SelectedTabIndex = 0
             Me.PupilViewModel.ContactViewModel = Me
 
-            ' The pupil replies are never checked, so the pupil is flagged loaded even after a
-            ' failed call.
+            ' The pupil is flagged loaded only after all replies succeed, so a failed call is
+            ' retried.
             Me.PupilLoaded = True
 
             'Force a refresh as the UI would have beeen frozen
@@ -168,6 +180,10 @@ Partial Public Class ContactViewModel
 
             'have to retrieve the store sub screen
             svrReply = Await Me.SchoolViewModel.LKSchoolViewModel.GetItemAsync(Me.ContactID)
+            If svrReply.Success = False Then
+                BaseViewModel.DisplayErrorMessage("Get User Details", svrReply.ErrorContext, True, Nothing)
+                Exit Function
+            End If
 
             'populate other screen parts
             svrReply = Await Me.SchoolViewModel.GetItemAsync(-1)
