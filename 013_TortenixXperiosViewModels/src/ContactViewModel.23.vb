@@ -14,7 +14,7 @@ Partial Public Class ContactViewModel
     Private Async Function GetContactEmailsAsync() As Task(Of List(Of ContactEmail))
         Dim xResult As New List(Of ContactEmail)
         'Main contact email
-        If Me.SelectedTabIndex = 5 OrElse Me.ContactCategory = 32 Then
+        If Me.SelectedTabIndex = 5 OrElse (Me.ContactCategory And 32) = 32 Then
             ' A work address is added as primary. The general address is the fallback, added
             ' as not primary.
             If Me.WorkEmail <> "" Then
@@ -25,7 +25,7 @@ Partial Public Class ContactViewModel
         End If
 
         'Pupils have sub contacts
-        If Me.SelectedTabIndex = 7 OrElse Me.ContactCategory = 512 Then
+        If Me.SelectedTabIndex = 7 OrElse (Me.ContactCategory And 512) = 512 Then
             ' The pupil record and its guardian lookups load only once, when ItemModel is
             ' still Nothing; a later call reuses whatever PupilViewModel already holds.
             If Me.PupilViewModel.ItemModel Is Nothing Then
