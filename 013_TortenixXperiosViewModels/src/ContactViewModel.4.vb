@@ -815,8 +815,6 @@ Partial Public Class ContactViewModel
             Dim OldValue As Boolean = ZendevioContactID.HasValue
             If Not value Then
                 ZendevioContactID = Nothing
-            Else
-                ZendevioContactID = Nothing
             End If
             RaisePropertyChanged("ZendevioContactID_IsChecked")
             RaisePropertyChanged("ZendevioContactID_Visible")
