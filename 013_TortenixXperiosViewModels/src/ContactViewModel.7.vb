@@ -49,7 +49,7 @@ Partial Public Class ContactViewModel
             End If
         End Get
         Set(ByVal value As String)
-            If ChangePropertyValue(ZendevioContactModel.Email, value) Then
+            If ZendevioContactModel IsNot Nothing AndAlso ChangePropertyValue(ZendevioContactModel.Email, value) Then
                 RaisePropertyChanged("ZendevioSignIn")
                 RaisePropertyChanged("ZendevioSignIn_Visible")
             End If
