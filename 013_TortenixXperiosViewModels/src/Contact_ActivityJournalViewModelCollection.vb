@@ -616,7 +616,7 @@ Public Class Contact_ActivityJournalViewModelCollection
         End Get
         Set(ByVal value As LKContactViewModel)
             If MyBase.ChangePropertyValue(Of LKContactViewModel)(m_SelectedForwardContact, value) Then
-                RaisePropertyChanged("SelectedContact")
+                RaisePropertyChanged("SelectedForwardContact")
             End If
         End Set
     End Property
