@@ -412,7 +412,7 @@ Public Class Contact_FindExistingContactsViewModel
 			' The prior checked state is captured before the id is reassigned, so
 			' PropertyModified reports the state before the change.
 			Dim originalValue = Me.ZendevioContactID.HasValue
-			If value = False Then Me.ZendevioContactID = Nothing Else Me.ZendevioContactID = Nothing
+			If value = False Then Me.ZendevioContactID = Nothing
 			RaisePropertyChanged(NameOf(ZendevioContactID_IsChecked))
 			RaisePropertyChanged(NameOf(ZendevioContactID_Visible))
 			PropertyModified(NameOf(ZendevioContactID_IsChecked), originalValue, True)
