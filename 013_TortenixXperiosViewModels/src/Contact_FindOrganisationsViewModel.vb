@@ -120,7 +120,7 @@ Public Class Contact_FindOrganisationsViewModel
 #Region "Model Field Access Points: ContactID"
     <VSEditor("", "ContactID")> Public Overloads Property ContactID As Guid
         Get
-            Return If(Bootstrapper.IsDesignMode, Guid.Parse("00000000-0000-0000-0000-000000000000"), ItemModel?.ContactID)
+            Return If(Bootstrapper.IsDesignMode, Guid.Parse("00000000-0000-0000-0000-000000000000"), If(ItemModel?.ContactID, Guid.Empty))
         End Get
         Set(ByVal value As Guid)
             'Set the current Item Model field and update/refresh the ViewModel display fields
