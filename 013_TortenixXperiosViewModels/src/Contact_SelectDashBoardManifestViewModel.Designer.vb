@@ -74,8 +74,6 @@ Partial Public Class Contact_SelectDashBoardManifestViewModel
 
             If value = False Then
                 ContactID = Nothing
-            Else
-                ContactID = Nothing
             End If
 
             Call RaisePropertyChanged(NameOf(ContactID_IsChecked))
