@@ -99,8 +99,6 @@ Public Class Contact_SelectDashBoardSummaryByContactViewModel
                 Dim oldValue As Boolean = ContactID.HasValue
             If value = False Then
                 ContactID = Nothing
-            Else
-                ContactID = Nothing
             End If
             RaisePropertyChanged(NameOf(ContactID_IsChecked))
                 RaisePropertyChanged(NameOf(ContactID_Visible))
