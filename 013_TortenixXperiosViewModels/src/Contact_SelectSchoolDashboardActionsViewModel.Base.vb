@@ -81,8 +81,6 @@ Public Class Contact_SelectSchoolDashboardActionsViewModel
             Dim oldvalue = ContactID.HasValue
             If value = False Then
                 ContactID = Nothing
-            Else
-                ContactID = Nothing
             End If
             RaisePropertyChanged("ContactID_IsChecked")
             RaisePropertyChanged("ContactID_Visible")
