@@ -833,8 +833,8 @@ Public Class Contact_SelectSchoolDashboardActions_SLAViewModel
 
     Public ReadOnly Property VenueContactID_ToolTip() As String
         Get
-            Dim RetValue As String = UserDefinedToolTip("ContactID")
-            If RetValue = "" Then RetValue = "Enter ContactID"
+            Dim RetValue As String = UserDefinedToolTip("VenueContactID")
+            If RetValue = "" Then RetValue = "Enter VenueContactID"
             Return RetValue
         End Get
     End Property
