@@ -74,7 +74,8 @@ Public Class Contact_UpdateInvalidDiaryExportViewModelCollection
     Private Async Function LoadListAsync(ServerReply As ServerModelListReplyContext(Of Models.Contact_UpdateInvalidDiaryExportModel)) As Task
         ' Only a successful reply clears the list, so a failed fetch leaves the previous rows
         ' in place.
-        If ServerReply.Success Then VmList.Clear()
+        If Not ServerReply.Success Then Return
+        VmList.Clear()
 
         For Each Contact_UpdateInvalidDiaryExportModel As Models.Contact_UpdateInvalidDiaryExportModel In ServerReply.ModelList
             ' Each item attaches itself in its constructor. Items are initialised one at a
