@@ -218,7 +218,7 @@ Public Class CreditApprovalTaskViewModelCollection
                     .ParentCollection = Me,
                     .Visible = True,
                     .ID = rp.TransID,
-                    .Label = String.Format("Adjustment No: {0}  {1:c}", rp.TransNo, rp.TransValue),
+                    .Label = String.Format("Adjustment No: {0:000000#}  {1:c}", rp.TransNo, rp.TransValue),
                     .Description = sDescription,
                     .RefreshRequired = False
                 }
