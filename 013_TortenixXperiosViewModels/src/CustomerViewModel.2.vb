@@ -246,7 +246,7 @@ Partial Public Class CustomerViewModel
                     returnValue = returnValue & "Pay as You Go"
                 End If
 
-                If (Me.CustomerType And 3) <> 0 Then
+                If (Me.CustomerType And 3) = 3 Then
                     If returnValue <> "" Then returnValue = returnValue & " And "
                     returnValue = returnValue & "AnnualCommitment"
                 End If
