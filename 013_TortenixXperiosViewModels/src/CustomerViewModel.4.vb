@@ -255,7 +255,7 @@ Partial Public Class CustomerViewModel
             Dim Name As String = Me.GetDisplayName()
             If Name = "" Then
                 If Me.LKViewModel Is Nothing Then
-                    If Me.ContactViewModel.ContactName Is Nothing Then
+                    If Me.ContactViewModel Is Nothing OrElse Me.ContactViewModel.ContactName Is Nothing Then
                         Name = ""
                     Else
                         Name = Me.ContactViewModel.ContactName
