@@ -250,8 +250,6 @@ Partial Public Class CustomerViewModel
 
             If value = False Then
                 APIKey1 = Nothing
-            Else
-                APIKey1 = Nothing
             End If
 
             ' These notifications are raised after the assignment, so bindings read the
@@ -365,8 +363,6 @@ Partial Public Class CustomerViewModel
             Dim CurrentValue As Boolean = (APIKey2.HasValue)
 
             If value = False Then
-                APIKey2 = Nothing
-            Else
                 APIKey2 = Nothing
             End If
 
