@@ -695,7 +695,7 @@ Public ReadOnly Property Debtor_DDAmount As Decimal
 			' hides it.
 			Return 1
 		End If
-		Return Debtor_DebtorLK?.DDAmount
+		Return If(Debtor_DebtorLK?.DDAmount, 0D)
 	End Get
 End Property
 
@@ -922,7 +922,7 @@ Public ReadOnly Property Debtor_DDSubmittedAmount As Decimal
 		If Bootstrapper.IsDesignMode Then
 			Return 1
 		End If
-		Return Debtor_DebtorLK?.DDSubmittedAmount
+		Return If(Debtor_DebtorLK?.DDSubmittedAmount, 0D)
 	End Get
 End Property
 
