@@ -473,9 +473,8 @@ Partial Public Class DLAdjustmentViewModel
             Dim dsc As String = ""
             If Not UserGetLabelDsc("DiscountCodeID_DiscountCodeDsc", dsc) Then
                 ' This uses its own translation key, DiscountCodeDsc, so it can be translated
-                ' separately from the DiscountCode label even though the fallback text
-                ' matches.
-                dsc = XperiosLanguage.GetLanguageString("DiscountCodeDsc", "Discount Code")
+                ' separately from the DiscountCode label.
+                dsc = XperiosLanguage.GetLanguageString("DiscountCodeDsc", "Discount Code Description")
             End If
             Return dsc
         End Get
