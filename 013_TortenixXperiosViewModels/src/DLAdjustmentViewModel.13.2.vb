@@ -60,6 +60,7 @@ Partial Public Class DLAdjustmentViewModel
             ' The list is searched only when nothing is cached or LedgerCode now names another ID.
             ' Otherwise the cached item is reused without a search.
             If m_LedgerCode_LedgerCodeLK Is Nothing OrElse m_LedgerCode_LedgerCodeLK.ID <> Me.LedgerCode Then
+                m_LedgerCode_LedgerCodeLK = Nothing
 
                 If Me.ParentCollection IsNot Nothing Then
                     For Each Item In Me.ParentCollection.LedgerCodeLK
