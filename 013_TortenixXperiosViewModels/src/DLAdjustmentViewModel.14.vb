@@ -302,7 +302,7 @@ Public ReadOnly Property PupilID_SchoolYearOffset As Integer
         ' Design mode returns 1 rather than 0 so the designer sees the offset as set and the
         ' edit-mode check keeps the field visible.
         If Bootstrapper.IsDesignMode Then Return 1
-        Return PupilID_PupilLK?.SchoolYearOffset
+        Return If(PupilID_PupilLK?.SchoolYearOffset, 0)
     End Get
 End Property
 Public ReadOnly Property PupilID_SchoolYearOffset_Label As String
@@ -518,7 +518,7 @@ Public ReadOnly Property PupilID_YoungCarer As Boolean
         ' Design mode returns False. The field still shows in edit mode, since a Boolean has no
         ' empty state.
         If Bootstrapper.IsDesignMode Then Return System.Boolean.Parse("false")
-        Return PupilID_PupilLK?.YoungCarer
+        Return If(PupilID_PupilLK?.YoungCarer, False)
     End Get
 End Property
 Public ReadOnly Property PupilID_YoungCarer_Label As String
@@ -812,7 +812,7 @@ End Property
 Public ReadOnly Property PupilID_Contact1ShareInfoAllowed As Boolean
     Get
         If Bootstrapper.IsDesignMode Then Return System.Boolean.Parse("false")
-        Return PupilID_PupilLK?.Contact1ShareInfoAllowed
+        Return If(PupilID_PupilLK?.Contact1ShareInfoAllowed, False)
     End Get
 End Property
 Public ReadOnly Property PupilID_Contact1ShareInfoAllowed_Label As String
