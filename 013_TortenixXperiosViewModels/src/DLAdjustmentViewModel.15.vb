@@ -1089,7 +1089,7 @@ Partial Public Class DLAdjustmentViewModel
             If (IsDesignMode() = True) Then
                 PupilID_BlockAllCommunication = False
             Else
-                PupilID_BlockAllCommunication = PupilID_PupilLK?.BlockAllCommunication
+                PupilID_BlockAllCommunication = If(PupilID_PupilLK?.BlockAllCommunication, False)
             End If
 
         End Get
@@ -1195,7 +1195,7 @@ Partial Public Class DLAdjustmentViewModel
             If (IsDesignMode() = True) Then
                 PupilID_Contact2IncludeInCorrespondence = False
             Else
-                PupilID_Contact2IncludeInCorrespondence = PupilID_PupilLK?.Contact2IncludeInCorrespondence
+                PupilID_Contact2IncludeInCorrespondence = If(PupilID_PupilLK?.Contact2IncludeInCorrespondence, False)
             End If
 
         End Get
@@ -1255,7 +1255,7 @@ Partial Public Class DLAdjustmentViewModel
             If (IsDesignMode() = True) Then
                 PupilID_MatureStudent = False
             Else
-                PupilID_MatureStudent = PupilID_PupilLK?.MatureStudent
+                PupilID_MatureStudent = If(PupilID_PupilLK?.MatureStudent, False)
             End If
 
         End Get
