@@ -77,9 +77,10 @@ Partial Public Class DLAdjustmentViewModel
 					Return Nothing
 				Else
 					If m_Remission_RemissionLK IsNot Nothing Then
-						' An ID mismatch means Remission changed after caching; the empty branch
-						' falls through so the lists below are searched again.
+						' An ID mismatch means Remission changed after caching; the old entry is
+						' dropped so the lists below are searched again.
 						If m_Remission_RemissionLK.ID <> Remission Then
+							m_Remission_RemissionLK = Nothing
 						Else
 							Return m_Remission_RemissionLK
 						End If
