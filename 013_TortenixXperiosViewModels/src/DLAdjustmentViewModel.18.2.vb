@@ -31,6 +31,7 @@ Public Partial Class DLAdjustmentViewModel
                 ' ID no longer equals ServiceType. Repeated reads with an unchanged ID return
                 ' the cached item without scanning again.
                 If Me.m_ServiceType_ServiceTypeLK Is Nothing OrElse Me.m_ServiceType_ServiceTypeLK.ID <> Me.ServiceType Then
+                    Me.m_ServiceType_ServiceTypeLK = Nothing
                     If Me.ParentCollection IsNot Nothing Then
                         ' An item in a collection resolves against the collection's shared
                         ' lookup list rather than its own. The first item whose ID matches
@@ -50,9 +51,8 @@ Public Partial Class DLAdjustmentViewModel
                         Next xItm
                     End If
                 End If
-                ' This can be Nothing when no lookup item has the current ID and nothing was
-                ' cached before, so every dependent property reads it with ?. to tolerate
-                ' that.
+                ' This can be Nothing when no lookup item has the current ID, so every
+                ' dependent property reads it with ?. to tolerate that.
                 Return Me.m_ServiceType_ServiceTypeLK
             End If
         End Get
