@@ -205,7 +205,7 @@ Partial Public Class DLAdjustmentViewModel
             ' Visibility is re-raised here because, in Automatic browse mode, Bursary2_Visible
             ' depends on whether Bursary2 has a value.
             .RaisePropertyChanged("Bursary2_Visible")
-            .RaisePropertyChanged("Bursary2_Bursary2LK")
+            .RaisePropertyChanged("Bursary2_BursaryLK")
           End If
           'Data types that do not live in the related ContactLink
           ItemModel.MarkAsModified()
