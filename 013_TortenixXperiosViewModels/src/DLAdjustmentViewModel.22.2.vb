@@ -69,6 +69,7 @@ Partial Public Class DLAdjustmentViewModel
                 ' changes, the lookup list is searched again.
                 If m_Subsidy_SubsidyLK IsNot Nothing Then
                     If m_Subsidy_SubsidyLK.ID <> Subsidy Then
+                        m_Subsidy_SubsidyLK = Nothing
                     Else
                         Return m_Subsidy_SubsidyLK
                     End If
