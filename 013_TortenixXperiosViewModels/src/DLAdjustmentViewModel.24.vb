@@ -653,7 +653,7 @@ Partial Public Class DLAdjustmentViewModel
         End Get
         Set(value As Boolean)
             If Me.ChangePropertyValue(Of Boolean)(m_RemissionAllow, value, "") Then
-                Me.RaisePropertyChanged("RemissionAllow")
+                Me.RaisePropertyChanged("AllowRemissionSelection")
             End If
         End Set
     End Property
