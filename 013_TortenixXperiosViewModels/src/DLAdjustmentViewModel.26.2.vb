@@ -141,10 +141,11 @@ Partial Public Class DLAdjustmentViewModel
     ''' </summary>
     Private Sub CalculateMultiActivityDiscount()
 
-        ' Any type other than P or V, including N, leaves MultiDiscount as it already stands.
+        ' N clears MultiDiscount. Any type other than N, P or V leaves it as it already stands.
         Select Case MultiDiscountType
 
             Case "N"
+                MultiDiscount = 0
 
             Case "P"
                 MultiDiscount = DecimalExtensions.Percent(CalculationRunningAmount(XperiosEnums.CalculationStageEnum.MultiDiscount), MultiDiscountValue, 2)
@@ -172,7 +173,7 @@ Partial Public Class DLAdjustmentViewModel
         If Subsidy.HasValue Then
 
             SubsidyAmt =
-                If(Subsidy_SubsidyType = "V", CSng(Subsidy_SubsidyValue),
+                If(Subsidy_SubsidyType = "V", CDec(Subsidy_SubsidyValue),
                 DecimalExtensions.Percent(CalculationRunningAmount(XperiosEnums.CalculationStageEnum.Subsidy), Subsidy_SubsidyValue, 2))
 
             ' The subsidy is capped at the running amount whether it is a fixed value or a
