@@ -407,7 +407,7 @@ Set(value As System.Nullable(Of System.Guid))
     If Me.ChangePropertyValue(Me.ItemModel.AuthorisedBy, value, "AuthorisedBy") Then
         Me.RaisePropertyChanged("AuthorisedBy")
         Me.RaisePropertyChanged("AuthorisedBy_Visible")
-        Me.RaisePropertyChanged("AuthorisedBy_AuthorisedByLK")
+        Me.RaisePropertyChanged("AuthorisedBy_UserLK")
     End If
     Me.ItemModel.MarkAsModified()
     If Me.Attached Then Me.ParentCollection.Modified = True
