@@ -322,8 +322,6 @@ Partial Public Class DLAdjustmentViewModel
 
             If Value = False Then
                 SourceID = Nothing
-            Else
-                SourceID = Nothing
             End If
 
             ' The IsChecked change is recorded under its own name, "SourceID_IsChecked", with the
