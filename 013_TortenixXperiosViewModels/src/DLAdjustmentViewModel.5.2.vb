@@ -66,8 +66,6 @@ Partial Public Class DLAdjustmentViewModel
       Dim _old = SourceID IsNot Nothing
       If value = False Then
         SourceID = Nothing
-      Else
-        SourceID = Nothing
       End If
       RaisePropertyChanged("SourceID_IsChecked")
       RaisePropertyChanged("SourceID_Visible")
