@@ -30,6 +30,7 @@ Partial Public Class DLAdjustmentViewModel
                 ' The cached item is reused only while its ID still equals ActivityRate, so
                 ' changing ActivityRate forces a fresh scan on the next read.
                 If m_ActivityRate_ActivityRateLK Is Nothing OrElse m_ActivityRate_ActivityRateLK.ID <> ActivityRate Then
+                    m_ActivityRate_ActivityRateLK = Nothing
                     If ParentCollection IsNot Nothing Then
                         ' This is a linear scan in which the first item with a matching ID wins;
                         ' any later duplicates are ignored.
@@ -48,7 +49,7 @@ Partial Public Class DLAdjustmentViewModel
                         Next
                     End If
                 End If
-                ' If no item matched, the cache is not updated by the scan above.
+                ' If no item matched, the cache is left empty and Nothing is returned.
                 Return m_ActivityRate_ActivityRateLK
             End If
 
