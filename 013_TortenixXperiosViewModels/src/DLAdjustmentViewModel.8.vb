@@ -687,7 +687,7 @@ Partial Public Class DLAdjustmentViewModel
             ' The design sample is non-zero, so the Editing rule does not hide Duration in the
             ' designer.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Me.ActivityRate_ActivityRateLK?.Duration
+            Return If(Me.ActivityRate_ActivityRateLK?.Duration, 0)
         End Get
     End Property
 
