@@ -18,7 +18,7 @@ Partial Public Class DLAdjustmentViewModel
             ' When Bootstrapper.IsDesignMode is true a fixed sample value is returned and the
             ' lookup is not read. Otherwise the value comes from ActivityRate_ActivityRateLK
             ' through ?., so an unset lookup is not dereferenced.
-            Return If(Bootstrapper.IsDesignMode, 1, ActivityRate_ActivityRateLK?.ContactTimeBand1Pupils)
+            Return If(Bootstrapper.IsDesignMode, 1, If(ActivityRate_ActivityRateLK?.ContactTimeBand1Pupils, 0))
         End Get
     End Property
     Public ReadOnly Property ActivityRate_ContactTimeBand1Pupils_Label As String
@@ -61,7 +61,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblActivityRate", "ContactTimeBand1Duration")>
     Public ReadOnly Property ActivityRate_ContactTimeBand1Duration As Single
         Get
-            Return If(Bootstrapper.IsDesignMode, 1, ActivityRate_ActivityRateLK?.ContactTimeBand1Duration)
+            Return If(Bootstrapper.IsDesignMode, 1, If(ActivityRate_ActivityRateLK?.ContactTimeBand1Duration, 0.0F))
         End Get
     End Property
     Public ReadOnly Property ActivityRate_ContactTimeBand1Duration_Formatted As String
@@ -109,7 +109,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblActivityRate", "ContactTimeBand2Duration")>
     Public ReadOnly Property ActivityRate_ContactTimeBand2Duration As Single
         Get
-            Return If(Bootstrapper.IsDesignMode, 1, ActivityRate_ActivityRateLK?.ContactTimeBand2Duration)
+            Return If(Bootstrapper.IsDesignMode, 1, If(ActivityRate_ActivityRateLK?.ContactTimeBand2Duration, 0.0F))
         End Get
     End Property
     Public ReadOnly Property ActivityRate_ContactTimeBand2Duration_Formatted As String
@@ -153,7 +153,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblActivityRate", "OfferInstallments")>
     Public ReadOnly Property ActivityRate_OfferInstallments As Boolean
         Get
-            Return If(Bootstrapper.IsDesignMode, False, ActivityRate_ActivityRateLK?.OfferInstallments)
+            Return If(Bootstrapper.IsDesignMode, False, If(ActivityRate_ActivityRateLK?.OfferInstallments, False))
         End Get
     End Property
     Public ReadOnly Property ActivityRate_OfferInstallments_Label As String
@@ -318,7 +318,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblActivityRate", "OfferTermBreakStart")>
     Public ReadOnly Property ActivityRate_OfferTermBreakStart As Boolean
         Get
-            Return If(Bootstrapper.IsDesignMode, False, ActivityRate_ActivityRateLK?.OfferTermBreakStart)
+            Return If(Bootstrapper.IsDesignMode, False, If(ActivityRate_ActivityRateLK?.OfferTermBreakStart, False))
         End Get
     End Property
     Public ReadOnly Property ActivityRate_OfferTermBreakStart_Label As String
@@ -350,7 +350,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblActivityRate", "OfferDelivery")>
     Public ReadOnly Property ActivityRate_OfferDelivery As Boolean
         Get
-            Return If(Bootstrapper.IsDesignMode, False, ActivityRate_ActivityRateLK?.OfferDelivery)
+            Return If(Bootstrapper.IsDesignMode, False, If(ActivityRate_ActivityRateLK?.OfferDelivery, False))
         End Get
     End Property
     Public ReadOnly Property ActivityRate_OfferDelivery_Label As String
@@ -382,7 +382,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblActivityRate", "RequestDeposit")>
     Public ReadOnly Property ActivityRate_RequestDeposit As Boolean
         Get
-            Return If(Bootstrapper.IsDesignMode, False, ActivityRate_ActivityRateLK?.RequestDeposit)
+            Return If(Bootstrapper.IsDesignMode, False, If(ActivityRate_ActivityRateLK?.RequestDeposit, False))
         End Get
     End Property
     Public ReadOnly Property ActivityRate_RequestDeposit_Label As String
@@ -414,7 +414,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblActivityRate", "DiscountIfPupilInCentreTuition")>
     Public ReadOnly Property ActivityRate_DiscountIfPupilInCentreTuition As Single
         Get
-            Return If(Bootstrapper.IsDesignMode, 1, ActivityRate_ActivityRateLK?.DiscountIfPupilInCentreTuition)
+            Return If(Bootstrapper.IsDesignMode, 1, If(ActivityRate_ActivityRateLK?.DiscountIfPupilInCentreTuition, 0.0F))
         End Get
     End Property
     Public ReadOnly Property ActivityRate_DiscountIfPupilInCentreTuition_Formatted As String
@@ -463,7 +463,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblActivityRate", "DiscountIfPupilInDirectSchoolTuition")>
     Public ReadOnly Property ActivityRate_DiscountIfPupilInDirectSchoolTuition As Single
         Get
-            Return If(Bootstrapper.IsDesignMode, 1, ActivityRate_ActivityRateLK?.DiscountIfPupilInDirectSchoolTuition)
+            Return If(Bootstrapper.IsDesignMode, 1, If(ActivityRate_ActivityRateLK?.DiscountIfPupilInDirectSchoolTuition, 0.0F))
         End Get
     End Property
     Public ReadOnly Property ActivityRate_DiscountIfPupilInDirectSchoolTuition_Formatted As String
@@ -507,7 +507,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblActivityRate", "DiscountIfPupilInIndirectSchoolTuition")>
     Public ReadOnly Property ActivityRate_DiscountIfPupilInIndirectSchoolTuition As Single
         Get
-            Return If(Bootstrapper.IsDesignMode, 1, ActivityRate_ActivityRateLK?.DiscountIfPupilInIndirectSchoolTuition)
+            Return If(Bootstrapper.IsDesignMode, 1, If(ActivityRate_ActivityRateLK?.DiscountIfPupilInIndirectSchoolTuition, 0.0F))
         End Get
     End Property
     Public ReadOnly Property ActivityRate_DiscountIfPupilInIndirectSchoolTuition_Formatted As String
@@ -551,7 +551,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblActivityRate", "DiscountIfPupilInGroup")>
     Public ReadOnly Property ActivityRate_DiscountIfPupilInGroup As Single
         Get
-            Return If(Bootstrapper.IsDesignMode, 1, ActivityRate_ActivityRateLK?.DiscountIfPupilInGroup)
+            Return If(Bootstrapper.IsDesignMode, 1, If(ActivityRate_ActivityRateLK?.DiscountIfPupilInGroup, 0.0F))
         End Get
     End Property
     Public ReadOnly Property ActivityRate_DiscountIfPupilInGroup_Formatted As String
