@@ -26,6 +26,7 @@ Partial Public Class DLAdjustmentViewModel
 				' The list is searched only when nothing is cached or the cached item's ID differs
 				' from AcademicYear. After a match, repeat reads skip the loop.
 				If m_AcademicYear_AcademicYearLK Is Nothing OrElse m_AcademicYear_AcademicYearLK.ID <> AcademicYear Then
+					m_AcademicYear_AcademicYearLK = Nothing
 					If ParentCollection IsNot Nothing Then
 						' Items in a collection search the collection's shared list. A standalone
 						' item uses its own AcademicYearLK.
