@@ -429,7 +429,7 @@ Partial Public Class DLAdjustmentViewModel
                 If ChangePropertyValue(ItemModel.AuthorisedBy, value, "AuthorisedBy") Then
                     RaisePropertyChanged("AuthorisedBy")
                     RaisePropertyChanged("AuthorisedBy_Visible")
-                    RaisePropertyChanged("AuthorisedBy_AuthorisedByLK")
+                    RaisePropertyChanged("AuthorisedBy_UserLK")
                 End If
                 CType(ItemModel, BaseModel).MarkAsModified()
                 If Attached Then
@@ -639,7 +639,7 @@ Partial Public Class DLAdjustmentViewModel
                 If ChangePropertyValue(ItemModel.Bursary1, value, "Bursary1") Then
                     RaisePropertyChanged("Bursary1")
                     RaisePropertyChanged("Bursary1_Visible")
-                    RaisePropertyChanged("Bursary1_Bursary1LK")
+                    RaisePropertyChanged("Bursary1_BursaryLK")
                 End If
                 CType(ItemModel, BaseModel).MarkAsModified()
                 If Attached Then
