@@ -168,8 +168,6 @@ Public Class DLAdjustment_GenerateCreditsFromMissingLessonsViewModel : Inherits 
             Dim cVal As Boolean = Me.ContactActivity.HasValue
             If value = False Then
                 Me.ContactActivity = Nothing
-            Else
-                Me.ContactActivity = Nothing
             End If
             RaisePropertyChanged("ContactActivity_IsChecked")
             RaisePropertyChanged("ContactActivity_Visible")
@@ -356,9 +354,8 @@ Public Class DLAdjustment_GenerateCreditsFromMissingLessonsViewModel : Inherits 
                     Return True
                 Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ShowIfHasValue
                     If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
-                        ' Only zero hides the field: with a null ErrorNumber the comparison
-                        ' yields Nothing, which If treats as False, so a null number is shown.
-                        If Me.ErrorNumber = 0 Then
+                        ' A null or zero ErrorNumber hides the field.
+                        If Me.ErrorNumber.GetValueOrDefault() = 0 Then
                             Return False
                         Else
                             Return True
