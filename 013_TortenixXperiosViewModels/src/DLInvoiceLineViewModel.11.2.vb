@@ -190,6 +190,7 @@ Partial Public Class DLInvoiceLineViewModel
                 ' Resolve again only when nothing is cached or the cached item has a different ID
                 ' from LedgerCode. A matching cached item is reused without scanning the list.
                 If ((m_LedgerCode_LedgerCodeLK Is Nothing OrElse m_LedgerCode_LedgerCodeLK.ID <> LedgerCode)) Then
+                    Me.m_LedgerCode_LedgerCodeLK = Nothing
                     'read the parent collection - not alwyas populated
                     If Not ParentCollection Is Nothing Then
                         ' An attached line searches the collection's shared LedgerCodeLK list
