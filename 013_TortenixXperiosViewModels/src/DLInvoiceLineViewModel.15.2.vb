@@ -676,6 +676,7 @@ Public Partial Class DLInvoiceLineViewModel
             ' only on first use or after ServiceType changes. The search stops at the first entry
             ' with a matching ID.
             If m_ServiceType_ServiceTypeLK Is Nothing OrElse m_ServiceType_ServiceTypeLK.ID <> ServiceType Then
+                m_ServiceType_ServiceTypeLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each loVar In ParentCollection.ServiceTypeLK
                         If loVar.ID = ServiceType Then
