@@ -462,7 +462,7 @@ Public Partial Class DLInvoiceLineViewModel
             ' A sample value for the designer; it is not a real subsidy.
             If (Bootstrapper.IsDesignMode) Then Return 1.0
 
-            Return Subsidy_SubsidyLK?.SubsidyValue
+            Return If(Subsidy_SubsidyLK?.SubsidyValue, 0.0F)
         End Get
     End Property
 
@@ -901,7 +901,7 @@ Public Partial Class DLInvoiceLineViewModel
 
             ' The rate comes from the VAT code lookup. The VAT amount on the line is held
             ' separately in VATValue, and TransValue adds that amount, not this rate.
-            Return VATCode_VATCodeLK?.VATRate
+            Return If(VATCode_VATCodeLK?.VATRate, 0D)
         End Get
     End Property
 
