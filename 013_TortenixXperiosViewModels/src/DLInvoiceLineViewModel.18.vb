@@ -139,6 +139,7 @@ Partial Public Class DLInvoiceLineViewModel
             Case Else
 
                 Dim y = GetError(NameOf(ServiceType_ServiceTypeCategory))
+                Return New ServerReplyContext("Service Type category is not supported")
 
 
         End Select
@@ -201,8 +202,9 @@ Partial Public Class DLInvoiceLineViewModel
             End If
 
             If dtfrom.HasValue Then
-                If text_DLARateModel.IncludeFA1 Then dtfrom = dtfrom & vbNewLine & "or"
-                If text_DLARateModel.IncludeFA2 Then dtfrom = dtfrom & vbNewLine & "or"
+                Dim dtfrom_Str As String = dtfrom.Value.ToString()
+                If text_DLARateModel.IncludeFA1 Then dtfrom_Str = dtfrom_Str & vbNewLine & "or"
+                If text_DLARateModel.IncludeFA2 Then dtfrom_Str = dtfrom_Str & vbNewLine & "or"
             End If
 
             Dim res As Decimal = 0
@@ -509,8 +511,9 @@ Partial Public Class DLInvoiceLineViewModel
 
 
             If dtfrom.HasValue Then
-                If text_DLARateModel.IncludeFA1 Then dtfrom = dtfrom & vbNewLine & "or"
-                If text_DLARateModel.IncludeFA2 Then dtfrom = dtfrom & vbNewLine & "or"
+                Dim dtfrom_Str As String = dtfrom.Value.ToString()
+                If text_DLARateModel.IncludeFA1 Then dtfrom_Str = dtfrom_Str & vbNewLine & "or"
+                If text_DLARateModel.IncludeFA2 Then dtfrom_Str = dtfrom_Str & vbNewLine & "or"
             End If
 
             Dim res As Decimal = 0
@@ -642,6 +645,7 @@ Partial Public Class DLInvoiceLineViewModel
     End Sub
 
     Private _calculateDebounceCts As CancellationTokenSource
+    Private ReadOnly _calculateLock As New SemaphoreSlim(1, 1)
 
     ''' <summary>
     ''' Each call cancels the pending one, so only the last call within delayMs reaches
@@ -667,9 +671,14 @@ Partial Public Class DLInvoiceLineViewModel
                          ' Covers a cancellation that arrives just as the delay completes.
                          If token.IsCancellationRequested Then Return
                          ' The debounce token is not passed on. Once started, a calculation runs
-                         ' to the end even if a newer call arrives.
-                         Await CalculateFee()
-                     Catch ex As TaskCanceledException
+                         ' to the end even if a newer call arrives; the newer one waits for it.
+                         Await _calculateLock.WaitAsync(token)
+                         Try
+                             Await CalculateFee()
+                         Finally
+                             _calculateLock.Release()
+                         End Try
+                     Catch ex As OperationCanceledException
                          ' Ignore cancellation
                      End Try
                  End Function)
