@@ -50,7 +50,7 @@ Partial Public Class DLInvoiceLineViewModel
                 ' changes, the list is searched again.
                 If m_Subsidy_SubsidyLK IsNot Nothing Then
                     If m_Subsidy_SubsidyLK.ID <> Me.Subsidy Then
-                        'continue
+                        m_Subsidy_SubsidyLK = Nothing
                     Else
                         Return m_Subsidy_SubsidyLK
                     End If
