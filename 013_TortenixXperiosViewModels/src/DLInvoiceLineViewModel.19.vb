@@ -71,12 +71,15 @@ Partial Public Class DLInvoiceLineViewModel
             ' The line is marked changed even when the reply reports failure.
             Me.Modified = True
             Me.ToolbarCoordinator.RefreshToolbarOnce()
+            If onComplete IsNot Nothing Then onComplete(reply)
             Return reply
         Catch ex As OperationCanceledException
             ' A cancelled run skips the error display, the Modified flag and the toolbar refresh.
             Return Nothing
         Finally
-            Me.IsCalculating = False
+            SyncLock _calculationLock
+                If Not calculationToken.IsCancellationRequested Then Me.IsCalculating = False
+            End SyncLock
         End Try
     End Function
 #End Region
