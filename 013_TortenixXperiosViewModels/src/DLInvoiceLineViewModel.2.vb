@@ -34,7 +34,7 @@ Partial Public Class DLInvoiceLineViewModel
                 RaisePropertyChanged(NameOf(DiscountCodeID_Visible))
                 ' Named as a string, so renaming the lookup property is not caught at compile
                 ' time.
-                RaisePropertyChanged("DiscountCodeID_DiscountCodeIDLK")
+                RaisePropertyChanged("DiscountCodeID_DiscountCodeLK")
             End If
             ' Runs even when hasChanged is False. Any assignment, including one with the current
             ' value, flags the item, the parent collection and this view model as modified.
