@@ -26,6 +26,7 @@ Partial Public Class DLInvoiceLineViewModel
                 DiscountCodeID = New Guid?
                 DiscountCodeAmt = 0
                 RaisePropertyChanged("DiscountCodeID_Visible")
+                vReply = New CommandReplyContext(True)
             Case Else
                 vReply = New CommandReplyContext(False)
         End Select
