@@ -266,7 +266,7 @@ Public Property Bursary1 As Guid?
       If ChangePropertyValue(ItemModel.Bursary1, value, "Bursary1") Then
         RaisePropertyChanged("Bursary1")
         RaisePropertyChanged("Bursary1_Visible")
-        RaisePropertyChanged("Bursary1_Bursary1LK")
+        RaisePropertyChanged("Bursary1_BursaryLK")
       End If
       ItemModel.MarkAsModified()
       If Attached Then ParentCollection.Modified = True
@@ -527,7 +527,7 @@ Public Property Bursary2 As Guid?
       If ChangePropertyValue(ItemModel.Bursary2, value, "Bursary2") Then
         RaisePropertyChanged("Bursary2")
         RaisePropertyChanged("Bursary2_Visible")
-        RaisePropertyChanged("Bursary2_Bursary2LK")
+        RaisePropertyChanged("Bursary2_BursaryLK")
       End If
       ItemModel.MarkAsModified()
       If Attached Then ParentCollection.Modified = True
