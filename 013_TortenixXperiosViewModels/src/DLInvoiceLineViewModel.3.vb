@@ -386,8 +386,6 @@ Public Partial Class DLInvoiceLineViewModel
 			Dim oldvalue As Boolean = SourceID.HasValue
 			If value = False Then
 				SourceID = Nothing
-			Else
-				SourceID = Nothing
 			End If
 			RaisePropertyChanged("SourceID_IsChecked")
 			RaisePropertyChanged("SourceID_Visible")
