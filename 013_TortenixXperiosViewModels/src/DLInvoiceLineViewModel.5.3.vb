@@ -29,6 +29,7 @@ Partial Public Class DLInvoiceLineViewModel
                     ' The cached lookup is reused until ActivityRate changes, so repeated
                     ' binding reads skip the linear scan over the list.
                     If m_ActivityRate_ActivityRateLK Is Nothing OrElse m_ActivityRate_ActivityRateLK.ID <> ActivityRate Then
+                        m_ActivityRate_ActivityRateLK = Nothing
                         ' A line held in a collection searches the collection's shared list.
                         ' Only a standalone line uses its own ActivityRateLK.
                         If ParentCollection IsNot Nothing Then
