@@ -75,7 +75,7 @@ Public Partial Class DLInvoiceLineViewModel
                 '   if no - override and set applysiblingdiscount = false
                 'if <= 1 is noop
 
-                If siblingListReplyContext.ModelList.Where(Function(c As ContactModel) c.RelationshipEnum = ContactModel.RelationshipEnumEnum.Son Or c.RelationshipEnum = ContactModel.RelationshipEnumEnum.Daughter).Count > 0 Then
+                If siblingListReplyContext.ModelList.Where(Function(c As ContactModel) c.RelationshipEnum = ContactModel.RelationshipEnumEnum.Son Or c.RelationshipEnum = ContactModel.RelationshipEnumEnum.Daughter).Count > 1 Then
 
                     'Ordered by age, pick first
 
