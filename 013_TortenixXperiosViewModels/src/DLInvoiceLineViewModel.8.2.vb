@@ -63,25 +63,31 @@ Partial Public Class DLInvoiceLineViewModel
                     ' The load runs on a task that is not awaited. This getter returns the
                     ' cache as it stands at this moment, which can be Nothing or the
                     ' previously linked line. The loaded line becomes visible on a later read.
+                    Dim requestedID = SubsidyTransLineID
                     System.Threading.Tasks.Task.Run(Async Function() As Task
                                                         Dim LK_DLInvoiceLinesCollection = Await RuntimeData.GetLKDLInvoiceLines(False)
                                                         ' The shared runtime lookup list is checked first,
                                                         ' so a line already held there needs no database
                                                         ' call.
-                                                        If LK_DLInvoiceLinesCollection.ContainsKey(SubsidyTransLineID) = True Then
-                                                            m_SubsidyTransLineID_DLInvoiceLineLK = LK_DLInvoiceLinesCollection(SubsidyTransLineID)
+                                                        If LK_DLInvoiceLinesCollection.ContainsKey(requestedID) = True Then
+                                                            If SubsidyTransLineID = requestedID AndAlso (m_SubsidyTransLineID_DLInvoiceLineLK Is Nothing OrElse m_SubsidyTransLineID_DLInvoiceLineLK.ID <> requestedID) Then
+                                                                m_SubsidyTransLineID_DLInvoiceLineLK = LK_DLInvoiceLinesCollection(requestedID)
+                                                            End If
                                                             Return
                                                         End If
 
                                                         ' This database read is the fallback. If it fails,
                                                         ' the cache stays as it was and the next read tries
                                                         ' again, because the IDs still differ.
-                                                        Dim rtnDLInvoiceLine = Await DLInvoiceLineProxy.Dao.GetAsync(m_Connection, Me.SubsidyTransLineID)
+                                                        Dim rtnDLInvoiceLine = Await DLInvoiceLineProxy.Dao.GetAsync(m_Connection, requestedID)
                                                         If rtnDLInvoiceLine.Success Then
                                                             ' The wrapper is built and assigned only after a
                                                             ' successful read.
-                                                            m_SubsidyTransLineID_DLInvoiceLineLK = New LKDLInvoiceLineViewModel(Me, NameOf(SubsidyTransLineID_DLInvoiceLineLK))
-                                                            m_SubsidyTransLineID_DLInvoiceLineLK.Data = rtnDLInvoiceLine.Data
+                                                            Dim loadedLK = New LKDLInvoiceLineViewModel(Me, NameOf(SubsidyTransLineID_DLInvoiceLineLK))
+                                                            loadedLK.Data = rtnDLInvoiceLine.Data
+                                                            If SubsidyTransLineID = requestedID AndAlso (m_SubsidyTransLineID_DLInvoiceLineLK Is Nothing OrElse m_SubsidyTransLineID_DLInvoiceLineLK.ID <> requestedID) Then
+                                                                m_SubsidyTransLineID_DLInvoiceLineLK = loadedLK
+                                                            End If
                                                         End If
                                                     End Function)
                 End If
