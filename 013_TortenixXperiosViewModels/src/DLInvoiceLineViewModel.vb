@@ -186,7 +186,7 @@ Partial Public Class DLInvoiceLineViewModel
                 If ChangePropertyValue(Of Nullable(Of Guid))(Me.ItemModel.Bursary1, value, "Bursary1") Then
                     RaisePropertyChanged("Bursary1")
                     RaisePropertyChanged("Bursary1_Visible")
-                    RaisePropertyChanged("Bursary1_Bursary1LK")
+                    RaisePropertyChanged("Bursary1_BursaryLK")
                 End If
                 Me.ItemModel.MarkAsModified()
                 If Me.Attached Then
@@ -377,7 +377,7 @@ Partial Public Class DLInvoiceLineViewModel
                 If ChangePropertyValue(Of Nullable(Of Guid))(Me.ItemModel.Bursary2, value, "Bursary2") Then
                     RaisePropertyChanged("Bursary2")
                     RaisePropertyChanged("Bursary2_Visible")
-                    RaisePropertyChanged("Bursary2_Bursary2LK")
+                    RaisePropertyChanged("Bursary2_BursaryLK")
                 End If
                 Me.ItemModel.MarkAsModified()
                 If Me.Attached Then
