@@ -89,7 +89,7 @@ Partial Public Class DLInvoiceViewModel
                 ' term is reset from it.
                 Me.RaisePropertyChanged("AvailableAcademicYearTermLK")
                 If InvoiceType = 2 Then
-                    AcademicYearTerm = AvailableAcademicYearTermLK.FirstOrDefault.ID
+                    If AvailableAcademicYearTermLK.Count > 0 Then AcademicYearTerm = AvailableAcademicYearTermLK.FirstOrDefault.ID
                 End If
         End Select
         ' Base handling runs after the dependent fields are reset, then the summary values are
