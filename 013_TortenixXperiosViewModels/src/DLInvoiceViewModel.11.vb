@@ -89,7 +89,7 @@ Partial Public Class DLInvoiceViewModel
         End If
         ' Payment schedule rule: the first invoice line's service must match a category, and
         ' the grand total must equal the schedule's matching annual amount.
-        If DebtorType.DebtorTypeEnum = DebtorTypeEnum.PaymentSchedule Then
+        If DebtorType.DebtorTypeEnum = DebtorTypeEnum.PaymentSchedule AndAlso DLInvoiceLineViewModelCollection.Count > 0 Then
             ' The rate is a percentage, so 20 becomes the factor 1.2 below.
             Dim myVat_Rate As Decimal = VatRateViewModel.ItemModelBase.NameValue
 
@@ -97,25 +97,25 @@ Partial Public Class DLInvoiceViewModel
             ' category is matched to its first lookup entry only.
             myService = LKServiceTypeViewModelCollection.ItemModelBase.FirstOrDefault(Function(x) x.ServiceTypeCategory = LKServiceTypeModel.LKServiceTypeModelServiceCategoryEnum.AdministrationCategory)
             ' The comparison is exact Decimal equality. With a fee of 120 and a rate of 20,
-            ' 120 / 1.2 * 1.2 gives 120, which only a grand total of exactly 120 matches.
-            If myService IsNot Nothing AndAlso myService.LKServiceTypeId = DLInvoiceLineViewModelCollection.ItemModelBase.First.LKServiceTypeId AndAlso ItemModel.GrandTotal = ((PaymentScheduleViewModel.ItemModelBase.AnnualAdminFee / (1 + myVat_Rate / 100)) * (1 + (myVat_Rate / 100))) Then Return myValue
+            ' 120 * 1.2 / 1.2 gives 120, which only a grand total of exactly 120 matches.
+            If myService IsNot Nothing AndAlso myService.LKServiceTypeId = DLInvoiceLineViewModelCollection.ItemModelBase.First.LKServiceTypeId AndAlso ItemModel.GrandTotal = ((PaymentScheduleViewModel.ItemModelBase.AnnualAdminFee * (1 + myVat_Rate / 100)) / (1 + (myVat_Rate / 100))) Then Return myValue
             myService = LKServiceTypeViewModelCollection.ItemModelBase.FirstOrDefault(Function(x) x.ServiceTypeCategory = LKServiceTypeModel.LKServiceTypeModelServiceCategoryEnum.EventCategory)
             ' The event category is compared with the annual cost directly, with no VAT
             ' factor.
             If myService IsNot Nothing AndAlso myService.LKServiceTypeId = DLInvoiceLineViewModelCollection.ItemModelBase.First.LKServiceTypeId AndAlso ItemModel.GrandTotal = PaymentScheduleViewModel.ItemModelBase.AnnualCost Then Return myValue
 
             myService = LKServiceTypeViewModelCollection.ItemModelBase.FirstOrDefault(Function(x) x.ServiceTypeCategory = LKServiceTypeModel.LKServiceTypeModelServiceCategoryEnum.InsuranceCategory)
-            If myService IsNot Nothing AndAlso myService.LKServiceTypeId = DLInvoiceLineViewModelCollection.ItemModelBase.First.LKServiceTypeId AndAlso ItemModel.GrandTotal = ((PaymentScheduleViewModel.ItemModelBase.AnnualInsuranceCost / (1 + myVat_Rate / 100)) * (1 + (myVat_Rate / 100))) Then Return myValue
+            If myService IsNot Nothing AndAlso myService.LKServiceTypeId = DLInvoiceLineViewModelCollection.ItemModelBase.First.LKServiceTypeId AndAlso ItemModel.GrandTotal = ((PaymentScheduleViewModel.ItemModelBase.AnnualInsuranceCost * (1 + myVat_Rate / 100)) / (1 + (myVat_Rate / 100))) Then Return myValue
 
             myService = LKServiceTypeViewModelCollection.ItemModelBase.FirstOrDefault(Function(x) x.ServiceTypeCategory = LKServiceTypeModel.LKServiceTypeModelServiceCategoryEnum.FulfilmentPaymentCategory)
-            If myService IsNot Nothing AndAlso myService.LKServiceTypeId = DLInvoiceLineViewModelCollection.ItemModelBase.First.LKServiceTypeId AndAlso ItemModel.GrandTotal = ((PaymentScheduleViewModel.ItemModelBase.AnnualFulfilmentFee / (1 + myVat_Rate / 100)) * (1 + (myVat_Rate / 100))) Then Return myValue
+            If myService IsNot Nothing AndAlso myService.LKServiceTypeId = DLInvoiceLineViewModelCollection.ItemModelBase.First.LKServiceTypeId AndAlso ItemModel.GrandTotal = ((PaymentScheduleViewModel.ItemModelBase.AnnualFulfilmentFee * (1 + myVat_Rate / 100)) / (1 + (myVat_Rate / 100))) Then Return myValue
 
             myService = LKServiceTypeViewModelCollection.ItemModelBase.FirstOrDefault(Function(x) x.ServiceTypeCategory = LKServiceTypeModel.LKServiceTypeModelServiceCategoryEnum.DebtCollectionCategory)
             ' The debt collection category is compared with the salary deduction amount.
-            If myService IsNot Nothing AndAlso myService.LKServiceTypeId = DLInvoiceLineViewModelCollection.ItemModelBase.First.LKServiceTypeId AndAlso ItemModel.GrandTotal = ((PaymentScheduleViewModel.ItemModelBase.SalaryDeduction / (1 + myVat_Rate / 100)) * (1 + (myVat_Rate / 100))) Then Return myValue
+            If myService IsNot Nothing AndAlso myService.LKServiceTypeId = DLInvoiceLineViewModelCollection.ItemModelBase.First.LKServiceTypeId AndAlso ItemModel.GrandTotal = ((PaymentScheduleViewModel.ItemModelBase.SalaryDeduction * (1 + myVat_Rate / 100)) / (1 + (myVat_Rate / 100))) Then Return myValue
 
             myService = LKServiceTypeViewModelCollection.ItemModelBase.FirstOrDefault(Function(x) x.ServiceTypeCategory = LKServiceTypeModel.LKServiceTypeModelServiceCategoryEnum.AbamAdministrationCategory)
-            If myService IsNot Nothing AndAlso myService.LKServiceTypeId = DLInvoiceLineViewModelCollection.ItemModelBase.First.LKServiceTypeId AndAlso ItemModel.GrandTotal = ((PaymentScheduleViewModel.ItemModelBase.AbamAnnualAdminFee / (1 + myVat_Rate / 100)) * (1 + (myVat_Rate / 100))) Then Return myValue
+            If myService IsNot Nothing AndAlso myService.LKServiceTypeId = DLInvoiceLineViewModelCollection.ItemModelBase.First.LKServiceTypeId AndAlso ItemModel.GrandTotal = ((PaymentScheduleViewModel.ItemModelBase.AbamAnnualAdminFee * (1 + myVat_Rate / 100)) / (1 + (myVat_Rate / 100))) Then Return myValue
 
         End If
         ' An invoice with no lines stays editable when no earlier rule has returned.
