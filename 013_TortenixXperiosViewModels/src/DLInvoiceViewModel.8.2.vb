@@ -149,6 +149,7 @@ Partial Public Class DLInvoiceViewModel
                 ' The cached lookup is reused while its ID still equals CreatedBy. A change to
                 ' CreatedBy forces a new search on the next read.
                 If m_CreatedBy_UserLK Is Nothing OrElse m_CreatedBy_UserLK.ID <> Me.CreatedBy Then
+                    m_CreatedBy_UserLK = Nothing
                     ' A model held in a collection searches the collection's shared user list,
                     ' never its own UserLK.
                     If Me.ParentCollection IsNot Nothing Then
