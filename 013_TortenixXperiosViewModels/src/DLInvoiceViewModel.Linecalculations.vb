@@ -36,7 +36,7 @@ Partial Public Class DLInvoiceLineViewModel
 
     Private Sub CalculateSubsidy()
 
-        ' With no subsidy, SubsidyAmt keeps whatever it already held.
+        ' With no subsidy, SubsidyAmt is cleared to 0.
         If Not Subsidy Is Nothing Then
             Select Case UseAs
                 Case UseAsEnum.DLCreditAdjustmentEntry, UseAsEnum.DLDebitAdjustmentEntry
@@ -67,6 +67,9 @@ Partial Public Class DLInvoiceLineViewModel
                 SubsidyAmt = CalculationRunningAmount(XperiosEnums.CalculationStageEnum.Subsidy)
 
             End If
+
+        Else
+            SubsidyAmt = 0
 
         End If
 
