@@ -559,9 +559,9 @@ Partial Public Class DLInvoiceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.AddMode
-                            ' VB treats Nothing as equal to "" here, so in Add mode a heading that
-                            ' is Nothing or empty stays hidden.
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
+                            ' VB treats Nothing as equal to "" here, so in View mode a heading that
+                            ' is Nothing or empty stays hidden; Add mode shows it for the user to enter.
                             If InvoiceHeading = "" Then
                                 Return False
                             Else
