@@ -529,7 +529,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorDateViewModel
             ' Captured before the assignment so PropertyModified receives the earlier checked
             ' state.
             Dim OriginalValue As Boolean = (PaymentSchedule.HasValue)
-            PaymentSchedule = If(value, Nothing, Nothing)
+            PaymentSchedule = If(value, PaymentSchedule, Nothing)
 
             ' These notifications are raised whether or not the underlying value changed.
             RaisePropertyChanged("PaymentSchedule_IsChecked")
