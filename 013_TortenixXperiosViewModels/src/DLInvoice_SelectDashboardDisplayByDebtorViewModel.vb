@@ -582,7 +582,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
             ' Assigning through PaymentSchedule runs that setter, which raises the value and
             ' visibility events and marks the model, the row and an attached list as modified.
             ' With no model, only the events below are raised.
-            Me.PaymentSchedule = If(value = True, CType(Nothing, Guid?), Nothing)
+            Me.PaymentSchedule = If(value = True, Me.PaymentSchedule, Nothing)
             Me.RaisePropertyChanged("PaymentSchedule_IsChecked")
             Me.RaisePropertyChanged("PaymentSchedule_Visible")
             MyBase.PropertyModified("PaymentSchedule_IsChecked", OldValue, True)
