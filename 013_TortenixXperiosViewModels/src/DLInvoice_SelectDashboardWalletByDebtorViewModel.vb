@@ -744,6 +744,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
             ' Captured before the notifications so PropertyModified gets the state from before the
             ' click.
             Dim CurrentValue As Boolean = Me.NextInstalment.HasValue
+            If value = False Then Me.NextInstalment = Nothing
             MyBase.RaisePropertyChanged("NextInstalment_IsChecked")
             MyBase.RaisePropertyChanged("NextInstalment_Visible")
             Me.PropertyModified(Of Boolean)("NextInstalment_IsChecked", CurrentValue, True)
@@ -942,6 +943,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
         End Get
         Set(value As Boolean)
             Dim CurrentValue As Boolean = Me.OutstandingDebt.HasValue
+            If value = False Then Me.OutstandingDebt = Nothing
             MyBase.RaisePropertyChanged("OutstandingDebt_IsChecked")
             MyBase.RaisePropertyChanged("OutstandingDebt_Visible")
             Me.PropertyModified(Of Boolean)("OutstandingDebt_IsChecked", CurrentValue, True)
@@ -1044,6 +1046,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
         End Get
         Set(value As Boolean)
             Dim CurrentValue As Boolean = Me.PaidValue.HasValue
+            If value = False Then Me.PaidValue = Nothing
             MyBase.RaisePropertyChanged("PaidValue_IsChecked")
             MyBase.RaisePropertyChanged("PaidValue_Visible")
             Me.PropertyModified(Of Boolean)("PaidValue_IsChecked", CurrentValue, True)
