@@ -262,8 +262,6 @@ Public Class DLInvoice_SelectPaymentDueByViewModel
 			Dim oldValue As Boolean = TransID.HasValue
 			If value = False Then
 				TransID = Nothing
-			Else
-				TransID = Nothing
 			End If
 			RaisePropertyChanged("TransID_IsChecked")
 			RaisePropertyChanged("TransID_Visible")
