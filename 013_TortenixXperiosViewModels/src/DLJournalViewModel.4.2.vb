@@ -192,7 +192,7 @@ Partial Public Class DLJournalViewModel
                 Return 1
             End If
 
-            Return Debtor_DebtorLK?.OutstandingBalance
+            Return If(Debtor_DebtorLK?.OutstandingBalance, 0D)
         End Get
     End Property
 
