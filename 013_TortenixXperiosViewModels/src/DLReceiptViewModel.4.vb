@@ -516,7 +516,7 @@ Partial Public Class DLReceiptViewModel
             If IsDesignMode Then
                 Return 1
             Else
-                Return Me.CardTransaction_CardTransactionLK?.RefundedValue
+                Return If(Me.CardTransaction_CardTransactionLK?.RefundedValue, 0D)
             End If
         End Get
     End Property
