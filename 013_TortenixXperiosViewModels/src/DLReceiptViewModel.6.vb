@@ -146,7 +146,7 @@ Partial Public Class DLReceiptViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Debtor_DebtorLK?.Individual
+                Return If(Debtor_DebtorLK?.Individual, False)
             End If
         End Get
     End Property
@@ -191,7 +191,7 @@ Partial Public Class DLReceiptViewModel
                 ' designer.
                 Return 1
             Else
-                Return Debtor_DebtorLK?.ContactCategory
+                Return If(Debtor_DebtorLK?.ContactCategory, 0)
             End If
         End Get
     End Property
