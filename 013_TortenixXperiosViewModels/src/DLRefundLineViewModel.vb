@@ -1379,19 +1379,23 @@ Partial Public Class DLRefundLineViewModel
     ''' </summary>
     Private Async Sub GetCardTransaction()
 
+        If Not CardTransaction.HasValue Then Return
+
         ' This is assigned before the await. Reads of TransactionRef made while the load is
         ' still running see a view model that is not Nothing, so they do not start a second
         ' load.
         CardTransactionViewModel = New CardTransactionViewModel(Nothing, False, Nothing, Nothing, False)
 
         ' CardTransaction must hold a value here. Calling .Value on an empty Guid? throws
-        ' InvalidOperationException, so a card-type line is expected to carry a linked card
-        ' transaction before TransactionRef is read.
+        ' InvalidOperationException, so a line with no linked card transaction returns above
+        ' before any load starts.
         Dim SR = Await CardTransactionViewModel.GetItemAsync(CardTransaction.Value, 0)
 
-        ' On failure the error is shown and TransactionRef is not raised again.
+        ' On failure the error is shown and TransactionRef is not raised again; the next read
+        ' tries the load again.
         If SR.Success = False Then
             BaseViewModel.DisplayErrorMessage("LoadAsync Card Transaction", SR.ErrorContext, True, Nothing)
+            CardTransactionViewModel = Nothing
         Else
             RaisePropertyChanged("TransactionRef")
         End If
