@@ -230,7 +230,7 @@ Partial Public Class DLRefundViewModel
         ' Debtor lookups load only when at least one line lacks its debtor lookup. With no
         ' lines, or with every line already filled, nothing is requested.
         If DLRefundLineViewModelCollection.VmList.Any(Function(DLCB As DLRefundLineViewModel) DLCB.Debtor_DebtorLK Is Nothing) = True Then
-            SR = Await LKDebtorViewModel.LoadSetAsync(VmList)
+            SR = Await LKDebtorViewModel.LoadSetAsync(DLRefundLineViewModelCollection.VmList)
         End If
 
     End Function
