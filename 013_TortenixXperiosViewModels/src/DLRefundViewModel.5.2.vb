@@ -497,6 +497,8 @@ Partial Public Class DLRefundViewModel
             'Check to see if the last lookup record returned is the one being requested if so just return that value to save a lookup
             If m_AuthorisedBy_UserLK Is Nothing OrElse m_AuthorisedBy_UserLK.ID <> AuthorisedBy Then
 
+                m_AuthorisedBy_UserLK = Nothing
+
                 'Lookup required value and cache it
                 If ParentCollection IsNot Nothing Then
 
