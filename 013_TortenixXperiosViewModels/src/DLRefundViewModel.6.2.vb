@@ -87,6 +87,7 @@ Partial Public Class DLRefundViewModel
                 ' longer equals CreatedBy. A cache that still matches is returned without
                 ' scanning. On duplicate IDs the first match wins.
                 If m_CreatedBy_UserLK Is Nothing OrElse m_CreatedBy_UserLK.ID <> CreatedBy Then
+                    m_CreatedBy_UserLK = Nothing
                     If Not ParentCollection Is Nothing Then
                         For Each vm In ParentCollection.UserLK
                             If vm.ID = CreatedBy Then
