@@ -99,7 +99,7 @@ Public Class DataImportViewModel
             ' The marker is cleared on the outgoing sheet before the swap and set on the
             ' incoming one only after it, so at most one sheet shows the join triangle at any
             ' time.
-            If m_SpreadsheetImportViewModel IsNot Nothing Then
+            If m_SpreadsheetImportViewModel IsNot Nothing AndAlso m_SpreadsheetImportViewModel IsNot value Then
                 m_SpreadsheetImportViewModel.ShowJoinTriangle = False
             End If
             If ChangePropertyValue(m_SpreadsheetImportViewModel, value, "") Then
@@ -1430,7 +1430,7 @@ Public Class DataImportViewModel
                     Case ImportStageEnum.CrossRef
                         Me.ImportStage = ImportStageEnum.Validate
                     Case ImportStageEnum.Commit
-                        Me.ImportStage = ImportStageEnum.Validate
+                        Me.ImportStage = ImportStageEnum.CrossRef
                 End Select
 
             ' This handler advances without checking NextVisible. The only guard is the
