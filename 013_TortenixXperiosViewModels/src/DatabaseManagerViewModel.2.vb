@@ -148,7 +148,7 @@ Partial Public Class DatabaseManagerViewModel
 
     Public ReadOnly Property Open_Label As String
         Get
-            Return XperiosLanguage.GetLanguageString("Open_ToolTip", "Open")
+            Return XperiosLanguage.GetLanguageString("Open_Label", "Open")
         End Get
     End Property
 
@@ -435,6 +435,7 @@ Partial Public Class DatabaseManagerViewModel
         Dim DfeNumber As String = AddSchoolModel.DFENumber
         If AddSchoolList.Find(Function(S As SchoolModel) S.DFENumber = DfeNumber) IsNot Nothing Then
             BaseViewModel.DisplayMessage("Existing DFE Number found", "This DFE Number has already been added to a school you have imported.")
+            Return False
         End If
 
         'Check for null field
@@ -556,6 +557,7 @@ Partial Public Class DatabaseManagerViewModel
             Return False
         ElseIf TeacherContactModel.AddressLine1 = "" AndAlso TeacherContactModel.PostCode = "" AndAlso TeacherContactModel.LandLine1 = "" AndAlso TeacherContactModel.Mobile1 = "" Then
             BaseViewModel.DisplayMessage("Missing fields", "One of Address Line 1, Postcode, Landline and Mobile must be filled. Please fill one in to continue.")
+            Return False
         End If
         Dim ContactID As Guid = Guid.NewGuid
         Dim TeacherID As Guid = Guid.NewGuid
