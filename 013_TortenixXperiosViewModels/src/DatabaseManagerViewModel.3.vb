@@ -63,14 +63,14 @@ Partial Public Class DatabaseManagerViewModel
 
     ''' <summary>
     ''' Minutes appear only above 60 seconds. For example, 75.25 s gives CLng 75, 75 \ 60 = 1, and
-    ''' 75.25 - 60 = 15.25, so the result is "1 mins 15.25 secs". CLng rounds to the nearest whole
-    ''' number rather than truncating, and CStr uses the current culture's decimal separator.
+    ''' 75.25 - 60 = 15.25, so the result is "1 mins 15.25 secs". Math.Floor truncates the seconds
+    ''' before CLng converts them, and CStr uses the current culture's decimal separator.
     ''' </summary>
     Private Function FormatTimeSpan(SW As Stopwatch) As String
         Dim TotalSeconds = SW.Elapsed.TotalSeconds
-        Dim Secs = CStr(TotalSeconds - ((CLng(TotalSeconds) \ 60) * 60)) & " secs"
+        Dim Secs = CStr(TotalSeconds - ((CLng(Math.Floor(TotalSeconds)) \ 60) * 60)) & " secs"
         If TotalSeconds > 60 Then
-            Secs = CLng(TotalSeconds) \ 60 & " mins " & Secs
+            Secs = CLng(Math.Floor(TotalSeconds)) \ 60 & " mins " & Secs
         End If
         Return Secs
     End Function
