@@ -146,6 +146,9 @@ Partial Public Class DatabaseManagerViewModel
         Using LanguageProxy = New LanguageProxy
             ' Single quotes are doubled so the name stays inside the filter's string literal.
             Dim LanguageResult = Await LanguageProxy.LanguageLookupAsync($"LanguageDsc='{SelectedLanguage.LanguageNativeName?.Replace("'", "''")}'")
+            If Not LanguageResult.Success Then
+                Exit Function
+            End If
             If LanguageResult.ModelList.Count > 0 Then
                 Me.LanguageID = LanguageResult.ModelList(0).ID
             Else
