@@ -119,7 +119,7 @@ Public Class DatabaseSchemaViewModel
             End If
             Dim NavProp As New NavigationProperty With {
                 .Association = Relationship.RelationshipName,
-                .Name = Relationship.ParentColumnName & " to " & CoreFunctions.Plural(ChildName),
+                .Name = Relationship.ParentColumnName & " to " & If(Relationship.ChildTableName.Substring(3).StartsWith("DL"), ChildName, CoreFunctions.Plural(ChildName)),
                 .FromRole = Relationship.ParentTableName,
                 .ToRole = Relationship.ChildTableName,
                 .ParentColumnName = Relationship.ParentColumnName,
