@@ -159,7 +159,7 @@ Public Class AttendeesStatisticsViewModel
         End Get
         Set(value As Integer)
             If Me.ChangePropertyValue(m_Threshold, value) Then
-                RaisePropertyChanged("Threshold")
+                RaisePropertyChanged("EventThreshold")
             End If
         End Set
     End Property
@@ -169,7 +169,7 @@ Public Class AttendeesStatisticsViewModel
         End Get
         Set(value As Integer)
             If Me.ChangePropertyValue(m_Capacity, value) Then
-                RaisePropertyChanged("Capacity")
+                RaisePropertyChanged("EventCapacity")
             End If
         End Set
     End Property
@@ -346,8 +346,8 @@ Public Class AttendeesStatisticsViewModel
         ' The ChartCollection, Capacity and Threshold setters on ChartDataViewModel raise no
         ' notification, so it has to be raised here after they are assigned.
         Me.ApplicationAnalysisData.RaisePropertyChanged("ChartCollection")
-        RaisePropertyChanged("Capacity")
-        RaisePropertyChanged("Threshold")
+        Me.ApplicationAnalysisData.RaisePropertyChanged("Capacity")
+        Me.ApplicationAnalysisData.RaisePropertyChanged("Threshold")
     End Sub
     Private Sub CalculateAnalysis()
         If Me.AnalysisData Is Nothing Then Me.AnalysisData = New ChartDataViewModel
