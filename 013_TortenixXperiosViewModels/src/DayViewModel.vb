@@ -89,6 +89,8 @@ Public Class DayViewModel
 		Set(value As Boolean)
 			If ChangePropertyValue(Of Boolean)(m_BankHoliday, value) = True Then
 				RaisePropertyChanged("BankHoliday")
+				RaisePropertyChanged("Icon")
+				RaisePropertyChanged("IconVisible")
 			End If
 		End Set
 	End Property
@@ -185,6 +187,9 @@ Public Class DayViewModel
 		Set(value As NonWorkingTimeViewModel)
 			If ChangePropertyValue(Of NonWorkingTimeViewModel)(m_NonWorkingTimeViewModel, value) = True Then
 				RaisePropertyChanged("NonWorkingTimeViewModel")
+				RaisePropertyChanged("Description")
+				RaisePropertyChanged("Description_Visible")
+				RaisePropertyChanged("TimeSpan_Visible")
 			End If
 		End Set
 	End Property
