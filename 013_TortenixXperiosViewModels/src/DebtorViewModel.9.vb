@@ -86,10 +86,11 @@ Partial Public Class DebtorViewModel
                     End If
                 End If
 
-                ' Once activity has been loaded, returning to the tab only refreshes the list; the
-                ' load and the toolbar refresh below are skipped.
+                ' Once activity has been loaded, returning to the tab only refreshes the list and the
+                ' toolbar; the load below is skipped.
                 If Me.DebtorActivityLoaded Then
                     Me.PupilActivityViewModelCollection.RefreshCollectionList(SetCurrentRecordEnum.SetCurrentRecord_NoChange)
+                    Me.ToolbarCoordinator.RefreshToolbarOnce()
                     Exit Select
                 End If
 
