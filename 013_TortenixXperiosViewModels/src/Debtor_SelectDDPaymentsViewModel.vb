@@ -1306,7 +1306,7 @@ Public Class Debtor_SelectDDPaymentsViewModel
 
     Public ReadOnly Property LastReceiptTransID_ToolTip As String
         Get
-            Dim result As String = UserDefinedToolTip("TransID")
+            Dim result As String = UserDefinedToolTip("LastReceiptTransID")
             If result = "" Then
                 result = XperiosLanguage.GetLanguageString("LastReceiptTransID_ToolTip", "Enter Last Receipt Trans ID")
             End If
