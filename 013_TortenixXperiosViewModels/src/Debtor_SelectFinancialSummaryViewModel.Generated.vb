@@ -113,6 +113,7 @@ Public Class Debtor_SelectFinancialSummaryViewModel
 			Dim oldValue As String = Me.ItemModel.LastCardPaymentStatus
 			If Me.ChangePropertyValue(Of String)(Me.ItemModel.LastCardPaymentStatus, value, "LastCardPaymentStatus") = True Then
 				RaisePropertyChanged("LastCardPaymentStatus")
+				RaisePropertyChanged("LastCardPaymentStatus_Formatted")
 			End If
 			Me.ItemModel.MarkAsModified()
 			If Me.Attached = True Then Me.ParentCollection.Modified = True
