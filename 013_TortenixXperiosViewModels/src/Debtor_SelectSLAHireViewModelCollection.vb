@@ -113,7 +113,7 @@ End Function
     End Property
     Public ReadOnly Property FinancialYearNo_ColLabel() As String
         Get
-            Return XperiosLanguage.GetLanguageString("FinancialYearNo", "Academic Year")
+            Return XperiosLanguage.GetLanguageString("FinancialYearNo", "Financial Year")
         End Get
     End Property
     Public Sub BuildByYearStructure()
