@@ -95,7 +95,7 @@ Public Class Debtor_SelectSLAPurchaseViewModelCollection
     End Property
     Public ReadOnly Property FinancialYearNo_ColLabel As String
         Get
-            Return XperiosLanguage.GetLanguageString("FinancialYearNo", "Academic Year")
+            Return XperiosLanguage.GetLanguageString("FinancialYearNo", "Financial Year")
         End Get
     End Property
 
