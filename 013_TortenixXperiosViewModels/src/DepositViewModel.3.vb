@@ -139,7 +139,7 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_OutstandingBalance As Decimal
         Get
             ' Design mode shows a sample balance of 1.
-            Return If(Bootstrapper.IsDesignMode, 1, Debtor_DebtorLK?.OutstandingBalance)
+            Return If(Bootstrapper.IsDesignMode, 1, (Debtor_DebtorLK?.OutstandingBalance).GetValueOrDefault())
         End Get
     End Property
     Public ReadOnly Property Debtor_OutstandingBalance_Formatted As String
@@ -194,7 +194,7 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_ScheduledPayments As Decimal
         Get
             ' Design mode shows a sample amount of 1.
-            Return If(Bootstrapper.IsDesignMode, 1, Debtor_DebtorLK?.ScheduledPayments)
+            Return If(Bootstrapper.IsDesignMode, 1, (Debtor_DebtorLK?.ScheduledPayments).GetValueOrDefault())
         End Get
     End Property
     Public ReadOnly Property Debtor_ScheduledPayments_Formatted As String
@@ -536,7 +536,7 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_Individual As Boolean
         Get
             ' Design mode shows the sample value False.
-            Return If(Bootstrapper.IsDesignMode, False, Debtor_DebtorLK?.Individual)
+            Return If(Bootstrapper.IsDesignMode, False, (Debtor_DebtorLK?.Individual).GetValueOrDefault())
         End Get
     End Property
     Public ReadOnly Property Debtor_Individual_Label As String
@@ -572,7 +572,7 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_ContactCategory As Integer
         Get
             ' Design mode shows a sample category of 1.
-            Return If(Bootstrapper.IsDesignMode, 1, Debtor_DebtorLK?.ContactCategory)
+            Return If(Bootstrapper.IsDesignMode, 1, (Debtor_DebtorLK?.ContactCategory).GetValueOrDefault())
         End Get
     End Property
     Public ReadOnly Property Debtor_ContactCategory_Label As String
