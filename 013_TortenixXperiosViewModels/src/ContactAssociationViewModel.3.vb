@@ -907,7 +907,7 @@ Partial Public Class ContactAssociationViewModel
                 Return CSng(1)
             End If
 
-            Return ChildContactID_ContactLK?.Latitude
+            Return (ChildContactID_ContactLK?.Latitude).GetValueOrDefault()
         End Get
     End Property
 

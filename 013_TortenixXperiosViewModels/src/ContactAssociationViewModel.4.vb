@@ -161,7 +161,7 @@ Partial Public Class ContactAssociationViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ChildContactID_ContactLK?.DebtorArchive
+                Return If(Me.ChildContactID_ContactLK?.DebtorArchive, False)
             End If
         End Get
     End Property
@@ -204,7 +204,7 @@ Partial Public Class ContactAssociationViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ChildContactID_ContactLK?.SchoolArchive
+                Return If(Me.ChildContactID_ContactLK?.SchoolArchive, False)
             End If
         End Get
     End Property
@@ -247,7 +247,7 @@ Partial Public Class ContactAssociationViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ChildContactID_ContactLK?.CentreArchive
+                Return If(Me.ChildContactID_ContactLK?.CentreArchive, False)
             End If
         End Get
     End Property
@@ -290,7 +290,7 @@ Partial Public Class ContactAssociationViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ChildContactID_ContactLK?.TeacherArchive
+                Return If(Me.ChildContactID_ContactLK?.TeacherArchive, False)
             End If
         End Get
     End Property
@@ -333,7 +333,7 @@ Partial Public Class ContactAssociationViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ChildContactID_ContactLK?.BookerArchive
+                Return If(Me.ChildContactID_ContactLK?.BookerArchive, False)
             End If
         End Get
     End Property
@@ -376,7 +376,7 @@ Partial Public Class ContactAssociationViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ChildContactID_ContactLK?.PupilArchive
+                Return If(Me.ChildContactID_ContactLK?.PupilArchive, False)
             End If
         End Get
     End Property
@@ -419,7 +419,7 @@ Partial Public Class ContactAssociationViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ChildContactID_ContactLK?.RepairerArchive
+                Return If(Me.ChildContactID_ContactLK?.RepairerArchive, False)
             End If
         End Get
     End Property
@@ -462,7 +462,7 @@ Partial Public Class ContactAssociationViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ChildContactID_ContactLK?.CustomerArchive
+                Return If(Me.ChildContactID_ContactLK?.CustomerArchive, False)
             End If
         End Get
     End Property
