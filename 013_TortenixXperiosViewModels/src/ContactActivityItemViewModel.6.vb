@@ -399,7 +399,7 @@ Partial Public Class ContactActivityItemViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1.0
             Else
-                Return Me.ContactID_ContactLK?.Longitude
+                Return If(Me.ContactID_ContactLK?.Longitude, 0)
             End If
         End Get
     End Property
@@ -461,7 +461,7 @@ Partial Public Class ContactActivityItemViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1.0
             Else
-                Return Me.ContactID_ContactLK?.Latitude
+                Return If(Me.ContactID_ContactLK?.Latitude, 0)
             End If
         End Get
     End Property
@@ -523,7 +523,7 @@ Partial Public Class ContactActivityItemViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ContactID_ContactLK?.BlockAllCommunication
+                Return If(Me.ContactID_ContactLK?.BlockAllCommunication, False)
             End If
         End Get
     End Property
@@ -718,7 +718,7 @@ Partial Public Class ContactActivityItemViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ContactID_ContactLK?.UserArchive
+                Return If(Me.ContactID_ContactLK?.UserArchive, False)
             End If
         End Get
     End Property
@@ -763,7 +763,7 @@ Partial Public Class ContactActivityItemViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ContactID_ContactLK?.DebtorArchive
+                Return If(Me.ContactID_ContactLK?.DebtorArchive, False)
             End If
         End Get
     End Property
@@ -808,7 +808,7 @@ Partial Public Class ContactActivityItemViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ContactID_ContactLK?.SchoolArchive
+                Return If(Me.ContactID_ContactLK?.SchoolArchive, False)
             End If
         End Get
     End Property
@@ -851,7 +851,7 @@ Partial Public Class ContactActivityItemViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ContactID_ContactLK?.CentreArchive
+                Return If(Me.ContactID_ContactLK?.CentreArchive, False)
             End If
         End Get
     End Property
@@ -894,7 +894,7 @@ Partial Public Class ContactActivityItemViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ContactID_ContactLK?.TeacherArchive
+                Return If(Me.ContactID_ContactLK?.TeacherArchive, False)
             End If
         End Get
     End Property
@@ -937,7 +937,7 @@ Partial Public Class ContactActivityItemViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ContactID_ContactLK?.BookerArchive
+                Return If(Me.ContactID_ContactLK?.BookerArchive, False)
             End If
         End Get
     End Property
@@ -980,7 +980,7 @@ Partial Public Class ContactActivityItemViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ContactID_ContactLK?.PupilArchive
+                Return If(Me.ContactID_ContactLK?.PupilArchive, False)
             End If
         End Get
     End Property
@@ -1023,7 +1023,7 @@ Partial Public Class ContactActivityItemViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ContactID_ContactLK?.RepairerArchive
+                Return If(Me.ContactID_ContactLK?.RepairerArchive, False)
             End If
         End Get
     End Property
