@@ -2755,10 +2755,9 @@ Public Class Contact_ActivityJournalViewModel
                             End If
 
                             ' The template is applied only when a template type is set and the
-                            ' body is not already a full document. The prefix check is
-                            ' case-sensitive, so a body starting "<!DOCTYPE html>" is still
-                            ' wrapped.
-                            If Me.EmailTemplateType <> 0 AndAlso Not m_HTMLBody.StartsWith("<!doctype html>") Then
+                            ' body is not already a full document. The prefix check ignores
+                            ' case, so a body starting "<!DOCTYPE html>" is not wrapped.
+                            If Me.EmailTemplateType <> 0 AndAlso Not m_HTMLBody.StartsWith("<!doctype html>", StringComparison.OrdinalIgnoreCase) Then
                                 ' {Content} is replaced first. Any "{Template}" text inside the
                                 ' message itself is therefore also replaced by the next step. This
                                 ' reads MasterTemplateContent from ParentCollection. With no
@@ -2786,7 +2785,7 @@ Public Class Contact_ActivityJournalViewModel
     ''' </summary>
     Public ReadOnly Property FromUserName_Formatted As String
         Get
-            Return (FromUserName.TrimStart)
+            Return (If(FromUserName, "").TrimStart)
         End Get
     End Property
 
@@ -2929,8 +2928,8 @@ Public Class Contact_ActivityJournalViewModel
     ''' to the activity, not to the item, so the item is fetched first to learn its ContactActivity.
     ''' </summary>
     Friend Async Function GetActivityAttachmentsAsync() As Task
-        ' Once the collection exists this method does nothing, so attachments load at most once
-        ' per instance.
+        ' Once the collection exists this method does nothing. A failed load clears it again, so
+        ' a later visit tries again.
         If ContactActivityAttachmentViewModelCollection Is Nothing Then
             Dim ContactActivityID As Guid = Guid.Empty
             Using ItemProxy As New ContactActivityItemProxy
@@ -2949,6 +2948,10 @@ Public Class Contact_ActivityJournalViewModel
                 ' the load therefore already sees it set and skips.
                 ContactActivityAttachmentViewModelCollection = New ContactActivityAttachmentViewModelCollection(Me, Nothing, True)
                 Dim AttachmentReply = Await ContactActivityAttachmentViewModelCollection.GetItemsByContactActivityAsync(ContactActivityID, False)
+                If Not AttachmentReply.Success Then
+                    BaseViewModel.DisplayErrorMessage("Load Attachments", AttachmentReply.ErrorContext, True, Nothing)
+                    ContactActivityAttachmentViewModelCollection = Nothing
+                End If
             End If
             ' AttachmentViewVisible depends on the collection and its count, and nothing else
             ' announces a change to it. It is raised after every load attempt that reaches this
