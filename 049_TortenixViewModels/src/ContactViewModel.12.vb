@@ -307,9 +307,10 @@ DoTab:
             If mess.Substring(mess.Length - 2, 2) <> "'s" Then
               mess &= "'s"
             End If
-            ' The first 15 characters of the category's enum member name are dropped, and the
-            ' rest names the details in the delete prompt.
-            mess &= " " & CC.ToString.Substring(15) & " details"
+            ' The first 15 characters ("ContactCategory") of the category's enum member name are
+            ' dropped, and the rest names the details in the delete prompt; a short name is kept.
+            Dim CCName As String = CC.ToString
+            mess &= " " & If(CCName.Length > 15, CCName.Substring(15), CCName) & " details"
 
             Dim Reply As ServerReplyContext =
                   Await Model.DeleteAsync(mess)
