@@ -89,10 +89,11 @@ Partial Public Class ContactViewModel
                 ' below.
                 If (zendevioContactModelReplyContext.ErrorContext.Message.IndexOf("does not exist") >= 0) Then
                     BaseViewModel.DisplayMessage("Get Zendevio Details", "The associated Zendevio Account will be removed as it no longer exists")
-                    ' Clearing the ID drops the link. The method then carries on and returns the
-                    ' ZendevioAccessViewModel load result, so this case reports success if that
-                    ' load succeeds.
+                    ' Clearing the ID and the model drops the link. The method then carries on and
+                    ' returns the ZendevioAccessViewModel load result, so this case reports success
+                    ' if that load succeeds.
                     Me.ZendevioContactID = Nothing
+                    Me.ZendevioContactModel = Nothing
                 Else
                     BaseViewModel.DisplayErrorMessage("Get Zendevio Details", zendevioContactModelReplyContext.ErrorContext.Message)
                     ServerReplyContext.Success = False
