@@ -102,7 +102,7 @@ Partial Public Class DLAdjustmentViewModel
                     ' Bursary2_Visible depends on Bursary2.HasValue when ViewMode is 0, so it
                     ' has to be notified whenever the value changes.
                     RaisePropertyChanged("Bursary2_Visible")
-                    RaisePropertyChanged("Bursary2_Bursary2LK")
+                    RaisePropertyChanged("Bursary2_BursaryLK")
                 End If
                 ' This runs whether or not ChangePropertyValue reported a change. Assigning
                 ' the current value again still marks the model, the parent collection and

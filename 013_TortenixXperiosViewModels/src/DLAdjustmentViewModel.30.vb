@@ -597,7 +597,7 @@ Set(value As System.Nullable(Of System.Guid))
         Me.RaisePropertyChanged("Bursary1")
         Me.RaisePropertyChanged("Bursary1_Visible")
         ' Notifies the bound lookup selection so it follows the raw bursary id.
-        Me.RaisePropertyChanged("Bursary1_Bursary1LK")
+        Me.RaisePropertyChanged("Bursary1_BursaryLK")
     End If
     Me.ItemModel.MarkAsModified()
     If Me.Attached Then Me.ParentCollection.Modified = True
