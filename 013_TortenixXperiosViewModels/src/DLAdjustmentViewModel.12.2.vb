@@ -18,7 +18,7 @@ Partial Public Class DLAdjustmentViewModel
   Public ReadOnly Property Debtor_Archive As Boolean
     Get
       If Bootstrapper.IsDesignMode Then Return False
-      Return Me.Debtor_DebtorLK?.Archive
+      Return If(Me.Debtor_DebtorLK?.Archive, False)
     End Get
   End Property
 

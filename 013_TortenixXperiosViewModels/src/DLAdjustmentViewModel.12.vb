@@ -354,7 +354,7 @@ Partial Public Class DLAdjustmentViewModel
             ' This sample is False, yet the field stays visible in the designer, because its
             ' visibility rule has no empty check.
             If Bootstrapper.IsDesignMode Then Return False
-            Return Me.Debtor_DebtorLK?.BlockAllCommunication
+            Return If(Me.Debtor_DebtorLK?.BlockAllCommunication, False)
         End Get
     End Property
 

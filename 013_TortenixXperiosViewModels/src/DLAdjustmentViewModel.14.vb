@@ -851,7 +851,7 @@ Public ReadOnly Property PupilID_Contact2ShareInfoAllowed As Boolean
     Get
         ' Design mode returns False for the second contact's consent, matching the first contact.
         If Bootstrapper.IsDesignMode Then Return System.Boolean.Parse("false")
-        Return PupilID_PupilLK?.Contact2ShareInfoAllowed
+        Return If(PupilID_PupilLK?.Contact2ShareInfoAllowed, False)
     End Get
 End Property
 

@@ -102,7 +102,7 @@ Partial Public Class DLAdjustmentViewModel
         Get
             ' At design time the flag shows as False, without reading the pupil lookup.
             If Bootstrapper.IsDesignMode Then Return False
-            Return PupilID_PupilLK?.FSM
+            Return If(PupilID_PupilLK?.FSM, False)
         End Get
     End Property
 
@@ -141,7 +141,7 @@ Partial Public Class DLAdjustmentViewModel
     Public ReadOnly Property PupilID_PupilPremium As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return PupilID_PupilLK?.PupilPremium
+            Return If(PupilID_PupilLK?.PupilPremium, False)
         End Get
     End Property
 
@@ -508,7 +508,7 @@ Partial Public Class DLAdjustmentViewModel
     Public ReadOnly Property PupilID_ConsentGiven1 As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return PupilID_PupilLK?.ConsentGiven1
+            Return If(PupilID_PupilLK?.ConsentGiven1, False)
         End Get
     End Property
 
@@ -541,7 +541,7 @@ Partial Public Class DLAdjustmentViewModel
     Public ReadOnly Property PupilID_ConsentGiven2 As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return PupilID_PupilLK?.ConsentGiven2
+            Return If(PupilID_PupilLK?.ConsentGiven2, False)
         End Get
     End Property
 
@@ -574,7 +574,7 @@ Partial Public Class DLAdjustmentViewModel
     Public ReadOnly Property PupilID_ConsentGiven3 As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return PupilID_PupilLK?.ConsentGiven3
+            Return If(PupilID_PupilLK?.ConsentGiven3, False)
         End Get
     End Property
 
@@ -607,7 +607,7 @@ Partial Public Class DLAdjustmentViewModel
     Public ReadOnly Property PupilID_ConsentGiven4 As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return PupilID_PupilLK?.ConsentGiven4
+            Return If(PupilID_PupilLK?.ConsentGiven4, False)
         End Get
     End Property
 
@@ -640,7 +640,7 @@ Partial Public Class DLAdjustmentViewModel
     Public ReadOnly Property PupilID_ConsentGiven5 As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return PupilID_PupilLK?.ConsentGiven5
+            Return If(PupilID_PupilLK?.ConsentGiven5, False)
         End Get
     End Property
 
@@ -673,7 +673,7 @@ Partial Public Class DLAdjustmentViewModel
     Public ReadOnly Property PupilID_ConsentGiven6 As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return PupilID_PupilLK?.ConsentGiven6
+            Return If(PupilID_PupilLK?.ConsentGiven6, False)
         End Get
     End Property
 

@@ -732,7 +732,7 @@ Partial Public Class DLAdjustmentViewModel
     Public ReadOnly Property ActivityRate_BandTimeEquivType As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Me.ActivityRate_ActivityRateLK?.BandTimeEquivType
+            Return If(Me.ActivityRate_ActivityRateLK?.BandTimeEquivType, False)
         End Get
     End Property
 
@@ -773,7 +773,7 @@ Partial Public Class DLAdjustmentViewModel
             ' The design sample is non-zero, so the Editing rule does not hide this field in the
             ' designer.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Me.ActivityRate_ActivityRateLK?.ContactTimeEquiv
+            Return If(Me.ActivityRate_ActivityRateLK?.ContactTimeEquiv, 0.0F)
         End Get
     End Property
 
