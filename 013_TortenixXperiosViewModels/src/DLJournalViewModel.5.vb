@@ -793,7 +793,7 @@ Partial Public Class DLJournalViewModel
     Public ReadOnly Property Debtor_OutstandingBalance() As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Debtor_DebtorLK?.OutstandingBalance
+            Return If(Debtor_DebtorLK?.OutstandingBalance, 0D)
         End Get
     End Property
 
