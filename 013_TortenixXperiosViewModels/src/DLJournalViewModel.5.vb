@@ -357,7 +357,7 @@ Partial Public Class DLJournalViewModel
             ' A non-zero sample keeps the amount visible in Details mode inside the designer,
             ' because zero amounts are hidden there.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Debtor_DebtorLK?.DDAmount
+            Return If(Debtor_DebtorLK?.DDAmount, 0D)
         End Get
     End Property
 
@@ -577,7 +577,7 @@ Partial Public Class DLJournalViewModel
     Public ReadOnly Property Debtor_DDSubmittedAmount() As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Debtor_DebtorLK?.DDSubmittedAmount
+            Return If(Debtor_DebtorLK?.DDSubmittedAmount, 0D)
         End Get
     End Property
 
@@ -850,7 +850,7 @@ Partial Public Class DLJournalViewModel
     Public ReadOnly Property Debtor_ScheduledPayments() As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Debtor_DebtorLK?.ScheduledPayments
+            Return If(Debtor_DebtorLK?.ScheduledPayments, 0D)
         End Get
     End Property
 
