@@ -186,7 +186,7 @@ Partial Public Class DLReceiptViewModel
                 ' designer.
                 Return 1
             Else
-                Return Me.Debtor_DebtorLK?.DDAmount
+                Return If(Me.Debtor_DebtorLK?.DDAmount, 0D)
             End If
         End Get
     End Property
@@ -464,7 +464,7 @@ Partial Public Class DLReceiptViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.Debtor_DebtorLK?.DDSubmittedAmount
+                Return If(Me.Debtor_DebtorLK?.DDSubmittedAmount, 0D)
             End If
         End Get
     End Property
@@ -743,7 +743,7 @@ Partial Public Class DLReceiptViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.Debtor_DebtorLK?.OutstandingBalance
+                Return If(Me.Debtor_DebtorLK?.OutstandingBalance, 0D)
             End If
         End Get
     End Property
@@ -813,7 +813,7 @@ Partial Public Class DLReceiptViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.Debtor_DebtorLK?.ScheduledPayments
+                Return If(Me.Debtor_DebtorLK?.ScheduledPayments, 0D)
             End If
         End Get
     End Property

@@ -104,7 +104,7 @@ Partial Public Class DLReceiptViewModel
     Public ReadOnly Property Debtor_Archive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Debtor_DebtorLK?.Archive
+            Return If(Debtor_DebtorLK?.Archive, False)
         End Get
     End Property
 

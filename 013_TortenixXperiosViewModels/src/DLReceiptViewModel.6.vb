@@ -839,7 +839,7 @@ Partial Public Class DLReceiptViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Debtor_DebtorLK?.BlockAllCommunication
+                Return If(Debtor_DebtorLK?.BlockAllCommunication, False)
             End If
         End Get
     End Property
