@@ -71,10 +71,10 @@ Partial Public Class DLInvoiceViewModel
             Case "InvoiceType"
                 RaisePropertyChanged("AcademicYearTerm_Visible")
                 ' For invoice type 2 the term is reset to the first available term, so a term
-                ' from the previous type or year is not kept. This expects at least one term
-                ' to be available.
+                ' from the previous type or year is not kept. With no term available it is
+                ' left as it is.
                 If InvoiceType = 2 Then
-                    AcademicYearTerm = AvailableAcademicYearTermLK.FirstOrDefault.ID
+                    If AvailableAcademicYearTermLK.Count > 0 Then AcademicYearTerm = AvailableAcademicYearTermLK.FirstOrDefault.ID
                 End If
                 ' The service types a line may use depend on the invoice type, so the current
                 ' line's list is refreshed and its service type reset to the first entry,
