@@ -1917,7 +1917,7 @@ Partial Public Class DashboardItemViewModel
 
         ElseIf ItemModel.WasDeleted Then
             Dim LkViewToRemove As LKDashboardItemViewModel = Nothing
-            If LKDashboardItemViewModelCollection IsNot Nothing Then
+            If LKDashboardItemViewModelCollection IsNot Nothing AndAlso LKDashboardItemViewModelCollection.VMLK IsNot Nothing Then
                 LkViewToRemove = LKDashboardItemViewModelCollection.VMLK.Where(Function(x) x.LKDashboardItemModel.DashboardItem = DashboardItem).FirstOrDefault
                 Dim LkModel = If(LkViewToRemove Is Nothing, Nothing, LkViewToRemove.LKDashboardItemModel)
                 LKDashboardItemViewModelCollection.VMLK.Remove(LkViewToRemove)
