@@ -361,7 +361,7 @@ Partial Public Class DepositViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.Debtor_DebtorLK?.BlockAllCommunication
+                Return (Me.Debtor_DebtorLK?.BlockAllCommunication).GetValueOrDefault()
             End If
         End Get
     End Property
