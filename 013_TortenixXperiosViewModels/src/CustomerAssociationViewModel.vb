@@ -1836,7 +1836,7 @@ Partial Public Class CustomerAssociationViewModel
                     If ReturnStr <> "" Then ReturnStr = ReturnStr + " And "
                     ReturnStr = ReturnStr + "Pay as You Go"
                 End If
-                If (Me.CustomerID_CustomerType And Models.CustomerModel.CustomerTypeEnum.AnnualCommitment) <> 0 Then
+                If (Me.CustomerID_CustomerType And Models.CustomerModel.CustomerTypeEnum.AnnualCommitment) = Models.CustomerModel.CustomerTypeEnum.AnnualCommitment Then
                     If ReturnStr <> "" Then ReturnStr = ReturnStr + " And "
                     ReturnStr = ReturnStr + "AnnualCommitment"
                 End If

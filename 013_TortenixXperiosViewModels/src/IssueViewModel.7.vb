@@ -374,9 +374,9 @@ Partial Public Class IssueViewModel
         Get
             Dim ret = ""
             ' Each flag set in CustomerType adds its text, joined with " And " in the fixed
-            ' order Invoiced, PayAsYouGo, AnnualCommitment, whatever the bit values are. For
-            ' example, a value with the Invoiced and AnnualCommitment bits set gives "Invoiced
-            ' And AnnualCommitment". A value with none of these bits set gives "".
+            ' order Invoiced, PayAsYouGo, AnnualCommitment. For example, 1 gives "Invoiced", and 3
+            ' (AnnualCommitment, both bits) gives "Invoiced And Pay as You Go And AnnualCommitment".
+            ' A value with none of these bits set gives "".
             If Not (UserGetFormattedValue("CustomerID_CustomerType", ret)) Then
 
                 If (Me.CustomerID_CustomerType And CustomerModel.CustomerTypeEnum.Invoiced) <> 0 Then
@@ -391,7 +391,7 @@ Partial Public Class IssueViewModel
                     ret += "Pay as You Go"
                 End If
 
-                If (Me.CustomerID_CustomerType And CustomerModel.CustomerTypeEnum.AnnualCommitment) <> 0 Then
+                If (Me.CustomerID_CustomerType And CustomerModel.CustomerTypeEnum.AnnualCommitment) = CustomerModel.CustomerTypeEnum.AnnualCommitment Then
                     If ret <> "" Then ret += " And "
                     ret += "AnnualCommitment"
                 End If

@@ -1277,7 +1277,7 @@ Public ReadOnly Property CustomerType_Formatted As String
                     If sText <> "" Then sText = sText & " And "
                     sText = sText & "Pay as You Go"
                 End If
-                If CustomerType And 3 Then
+                If (CustomerType And 3) = 3 Then
                     If sText <> "" Then sText = sText & " And "
                     sText = sText & "AnnualCommitment"
                 End If

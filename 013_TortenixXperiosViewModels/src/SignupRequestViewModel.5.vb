@@ -672,7 +672,7 @@ Partial Public Class SignupRequestViewModel
           If FormattedValue <> "" Then FormattedValue = FormattedValue & " And "
           FormattedValue = FormattedValue & "Pay as You Go"
         End If
-        If (CustomerID_CustomerType And 3) <> 0 Then
+        If (CustomerID_CustomerType And 3) = 3 Then
           If FormattedValue <> "" Then FormattedValue = FormattedValue & " And "
           FormattedValue = FormattedValue & "AnnualCommitment"
         End If
