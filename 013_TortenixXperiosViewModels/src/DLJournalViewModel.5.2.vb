@@ -65,7 +65,7 @@ Partial Public Class DLJournalViewModel
   Public ReadOnly Property Debtor_Archive As Boolean
     Get
       If Bootstrapper.IsDesignMode = True Then Return False
-      Return Debtor_DebtorLK?.Archive
+      Return If(Debtor_DebtorLK?.Archive, False)
     End Get
   End Property
 
