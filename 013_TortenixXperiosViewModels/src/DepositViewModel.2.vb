@@ -103,9 +103,8 @@ Partial Public Class DepositViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                ' When the link is Nothing, the result converts to the Decimal default, so a
-                ' missing transaction reads as 0.
-                Return CardTransaction_CardTransactionLK?.TransValue
+                ' When the link is Nothing, a missing transaction reads as 0.
+                Return If(CardTransaction_CardTransactionLK?.TransValue, 0D)
             End If
         End Get
     End Property
@@ -798,7 +797,7 @@ Partial Public Class DepositViewModel
             Else
                 ' With no refund link this reads as 0, which also makes the _Formatted text
                 ' show a zero currency amount.
-                Return RefundCardTransaction_CardTransactionLK?.RefundedValue
+                Return If(RefundCardTransaction_CardTransactionLK?.RefundedValue, 0D)
             End If
         End Get
     End Property
