@@ -228,6 +228,59 @@ Public Class LedgerAndSLATests
     End Function
 
     <Fact>
+    Public Async Function MonthlyScheduleKeyPastThePlansLastPaymentDateLeavesOnePaymentOfWhatIsOwed() As Task
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
+        ' Last academic year, with no term open: the plan's last payment date has passed.
+        Dim Start = XperiosViewModel.AcademicYearStart.AddYears(-1)
+        Dim Year As New AcademicYearModel With {.AcademicYear = Guid.NewGuid, .AcademicYearNo = Start.Year, .AcademicYearDsc = $"{Start.Year}/{Start.Year + 1}", .DefaultFirstSession = Start, .DefaultSessions = 10}
+        Using Proxy As New AcademicYearProxy
+            Assert.True((Await Proxy.UpdateAcademicYearModelAsync(Year)).Success)
+        End Using
+        Dim Debtor As New ContactModel With {.ContactName = "Ivo Kent", .Individual = True, .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategoryDebtor}
+        Using Proxy As New ContactProxy
+            Assert.True((Await Proxy.UpdateContactModelAsync(Debtor)).Success)
+        End Using
+        Using Proxy As New DebtorProxy
+            Assert.True((Await Proxy.UpdateDebtorModelAsync(New DebtorModel With {.Debtor = Debtor.ContactID, .ContactModel = Debtor})).Success)
+        End Using
+        ' An invoice of 120 on a monthly plan of two payments of 60: the first taken today, and its receipt
+        ' stored; the second pending.
+        Dim Plan As New PaymentScheduleModel With {.Debtor = Debtor.ContactID, .AcademicYear = Year.AcademicYear, .InstallmentOption = "M", .Status = "A"}
+        Using Proxy As New PaymentScheduleProxy
+            Assert.True((Await Proxy.UpdatePaymentScheduleModelListAsync(New List(Of PaymentScheduleModel) From {Plan})).Success)
+        End Using
+        Using Proxy As New PaymentScheduleLineProxy
+            Assert.True((Await Proxy.UpdatePaymentScheduleLineModelListAsync(New List(Of PaymentScheduleLineModel) From {
+                New PaymentScheduleLineModel With {.PaymentSchedule = Plan.PaymentSchedule, .Amount = 60, .Status = "S", .DueDate = Date.Today, .ScheduleDate = Date.Today, .ProcessDate = Date.Today},
+                New PaymentScheduleLineModel With {.PaymentSchedule = Plan.PaymentSchedule, .Amount = 60, .Status = "P", .DueDate = Date.Today.AddMonths(1), .ScheduleDate = Date.Today.AddMonths(1)}})).Success)
+        End Using
+        Dim Fees As New DLInvoiceModel With {.TransNo = 3, .Debtor = Debtor.ContactID, .TransValue = 120, .Status = "N", .InvoiceHeading = "Lessons", .AcademicYear = Year.AcademicYear, .PaymentSchedule = Plan.PaymentSchedule}
+        Using Proxy As New DLInvoiceProxy
+            Assert.True((Await Proxy.UpdateDLInvoiceModelListAsync(New List(Of DLInvoiceModel) From {Fees})).Success)
+        End Using
+        Using Proxy As New DLReceiptProxy
+            Assert.True((Await Proxy.UpdateDLReceiptModelListAsync(New List(Of DLReceiptModel) From {
+                New DLReceiptModel With {.TransID = Guid.NewGuid, .TransNo = 7, .TransType = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt, .Debtor = Debtor.ContactID, .TransValue = 60, .Status = "A", .InvoiceTransID = Fees.TransID}})).Success)
+        End Using
+        Await OpenCardTablesAsync()
+        Await SyncOnceAsync()
+
+        Dim Card = Await OpenContactCardAsync(Debtor)
+        Await TabChoice.ChooseDebtorTabAsync(Card, DebtorViewModel.TabIndexEnum.TabPaymentSchedule, Function() String.Join(" | ", Platform.Errors))
+        Dim Ledger = Card.ContactLedgerViewModelCollection
+        Dim Schedules = Ledger.PaymentScheduleViewModelCollection
+        Await Schedules.SetCurrentListItemAsync(Schedules.VmList.Single(Function(x) x.PaymentSchedule = Plan.PaymentSchedule))
+        Await Ledger.SetCurrentListItemAsync(Ledger.InvoiceList.Single(Function(x) x.TransID = Fees.TransID))
+        Platform.Clear()
+        Await ToolbarAsync(Card, "MonthlySchedule")
+
+        ' The pending payment takes the 60 still owed, a month after the one taken today.
+        Dim Schedule = CType(Ledger.CurrentListViewModel, DLInvoiceViewModel).PaymentScheduleViewModel
+        Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
+        Assert.Equal({(60D, Date.Today.AddMonths(1))}, Schedule.PaymentScheduleLineViewModelCollection.VmList.Where(Function(x) x.Status = "P" AndAlso (x.ItemModel Is Nothing OrElse Not x.ItemModel.IsDeleted)).Select(Function(x) (x.Amount, x.DueDate)).ToArray())
+    End Function
+
+    <Fact>
     Public Async Function SLAChosenOnTheSchoolCardTagsTheBookingsOfItsHirePlans() As Task
         Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim Year = Await StoreAcademicYearAsync()
