@@ -159,6 +159,31 @@ Public Class ContactLedgerTests
         Assert.Equal("", String.Join(" | ", Platform.Errors))
     End Function
 
+    <Fact>
+    Public Async Function DeleteOnTheDebtorTabDeletesTheDebtor() As Task
+        Dim Stored = Await StoreDebtorAsync("Kit Lane")
+        ' An individual's card is named by the first and last names, as the delete question names it.
+        Stored.Debtor.FirstName = "Kit"
+        Stored.Debtor.LastName = "Lane"
+        Stored.Debtor.MarkAsModified()
+        Using Proxy As New ContactProxy
+            Assert.True((Await Proxy.UpdateContactModelAsync(Stored.Debtor)).Success)
+        End Using
+        Await StartConsoleAsync()
+        Dim Card = Await OpenContactAsync(Stored.Debtor)
+        Await ChooseDebtorTabAsync(Card, DebtorViewModel.TabIndexEnum.TabLedger)
+        Platform.Clear()
+        Await ToolbarAsync(Card, "DeleteRecord")
+
+        ' The question answered Yes: the debtor, which nothing else uses, is deleted.
+        Assert.Equal("", String.Join(" | ", Platform.Errors))
+        Using Proxy As New DebtorProxy
+            Dim Read = Await Proxy.GetDebtorModelAsync(Stored.Debtor.ContactID, False)
+            Assert.True(Read.Success, Read.ErrorContext?.Message)
+            Assert.Null(Read.Model)
+        End Using
+    End Function
+
     ''' <summary>
     ''' The ledger's Post Invoice key pressed on the debtor's Invoices tab; its dialog returned.
     ''' </summary>
