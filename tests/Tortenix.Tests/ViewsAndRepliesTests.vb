@@ -192,6 +192,18 @@ Public Class ViewsAndRepliesTests
     End Function
 
     <Fact>
+    Public Async Function ImportWizardsBackFromCommitReturnsToTheCrossReferenceWithItsSheets() As Task
+        Dim Wizard As New DataImportViewModel With {.ImportStage = DataImportViewModel.ImportStageEnum.Commit}
+        Wizard.ImportSpreadSheets.Add(CType(New SheetStandIn().GetTransparentProxy(), ISpreadsheetImportViewModel))
+
+        Await Wizard.MenuBarButtonCommandExecuteAsync("Back")
+
+        Assert.Equal(DataImportViewModel.ImportStageEnum.CrossRef, Wizard.ImportStage)
+        Assert.Single(Wizard.ImportSpreadSheets)
+        Assert.Empty(Answers.Errors)
+    End Function
+
+    <Fact>
     Public Async Function IssueEntryOpensTheIssuesOfTheAssistanceManager() As Task
         Dim Console = Await StartConsoleAsync("Issue")
 
