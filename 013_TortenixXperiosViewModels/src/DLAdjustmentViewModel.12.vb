@@ -354,7 +354,7 @@ Partial Public Class DLAdjustmentViewModel
             ' This sample is False, yet the field stays visible in the designer, because its
             ' visibility rule has no empty check.
             If Bootstrapper.IsDesignMode Then Return False
-            Return Me.Debtor_DebtorLK?.BlockAllCommunication
+            Return If(Me.Debtor_DebtorLK?.BlockAllCommunication, False)
         End Get
     End Property
 
@@ -473,9 +473,8 @@ Partial Public Class DLAdjustmentViewModel
             Dim dsc As String = ""
             If Not UserGetLabelDsc("DiscountCodeID_DiscountCodeDsc", dsc) Then
                 ' This uses its own translation key, DiscountCodeDsc, so it can be translated
-                ' separately from the DiscountCode label even though the fallback text
-                ' matches.
-                dsc = XperiosLanguage.GetLanguageString("DiscountCodeDsc", "Discount Code")
+                ' separately from the DiscountCode label.
+                dsc = XperiosLanguage.GetLanguageString("DiscountCodeDsc", "Discount Code Description")
             End If
             Return dsc
         End Get
