@@ -2497,7 +2497,8 @@ Public Class AuditionEvidenceViewModel
     ''' </summary>
     Public Shadows ReadOnly Property MediaTypeNo() As MediaTypeNoEnum
         Get
-            If MediaType IsNot Nothing Then
+            ' A MediaType of Nothing is read as "", so only the link test can match.
+            Dim MediaType As String = If(Me.MediaType, "")
             ' The length guard keeps Substring from throwing on short types. For example
             ' "image/png" gives "image" and so Image, while a three-character type skips the first
             ' three tests. The prefix is lower-cased first, so "Image/PNG" also matches.
@@ -2515,7 +2516,6 @@ Public Class AuditionEvidenceViewModel
             ' markers counts as Word.
             If MediaType.Contains(".doc") OrElse MediaType.Contains("officedocument.word") Then Return MediaTypeNoEnum.Word
             If MediaType.Contains(".xls") OrElse MediaType.Contains("officedocument.spre") Then Return MediaTypeNoEnum.Spreadsheet
-            End If
             ' Reached only when none of the media type tests above matched.
             If LinkURL <> "" AndAlso LinkURL.ToLower.IndexOf("youtube") <> 0 Then Return MediaTypeNoEnum.YouTube
             Return MediaTypeNoEnum.None
