@@ -116,15 +116,16 @@ Public Class Application_CheckForDuplicateApplicationViewModel
             If ItemModel IsNot Nothing Then
                 ' Captured before the change so PropertyModified receives the previous value.
                 Dim OldValue As Integer = ItemModel.Result
-                If Not ChangePropertyValue(ItemModel.Result, Value, "Result") Then Return
-                RaisePropertyChanged("Result")
-                ItemModel.MarkAsModified()
-                ' Only attached items mark their parent collection as modified.
-                If Attached Then
-                    ParentCollection.Modified = True
+                If ChangePropertyValue(ItemModel.Result, Value, "Result") Then
+                    RaisePropertyChanged("Result")
+                    ItemModel.MarkAsModified()
+                    ' Only attached items mark their parent collection as modified.
+                    If Attached Then
+                        ParentCollection.Modified = True
+                    End If
+                    Modified = True
+                    PropertyModified("Result", OldValue, True)
                 End If
-                Modified = True
-                PropertyModified("Result", OldValue, True)
             End If
         End Set
     End Property
