@@ -171,7 +171,7 @@ Partial Public Class DLAdjustmentViewModel
         If UseAs <> UseAsEnum.DLCreditAdjustmentEntry Then
 
             If Me.Subsidy.HasValue Then
-                Me.SubsidyAmt = If(Me.Subsidy_SubsidyType = "V", CDec(Me.Subsidy_SubsidyValue), CDec((Me.CalculationRunningAmount(XperiosEnums.CalculationStageEnum.forSubsidyValue)).Percent(Me.Subsidy_SubsidyValue, 2)))
+                Me.SubsidyAmt = If(Me.Subsidy_SubsidyType = "V", CDec(Me.Subsidy_SubsidyValue), (Me.CalculationRunningAmount(XperiosEnums.CalculationStageEnum.forSubsidyValue)).Percent(Me.Subsidy_SubsidyValue, 2))
 
                 ' The cap applies to both flat and percentage subsidies.
                 If Me.SubsidyAmt > Me.CalculationRunningAmount(XperiosEnums.CalculationStageEnum.forSubsidyValue) Then
