@@ -331,6 +331,7 @@ Public Class frmGroupWaitingListMaintain
         ' Search results reach the form outside the control handlers, so Modified is set at the
         ' end of this method.
         If PupilLKItem IsNot Nothing Then
+            If PupilPayerLKItem IsNot Nothing Then m_Debtor = PupilPayerLKItem.ID.Value
             m_PupilId = PupilLKItem.ID.Value
 
             txtPupilName.Text = PupilLKItem.FirstName & " " & PupilLKItem.LastName
