@@ -1,4 +1,3 @@
-Imports System.Threading
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 ''' <summary>
@@ -128,16 +127,16 @@ Public Class BusManJournalViewModel
 
     End Function
 
-    Private ReadOnly m_LoadLock As New SemaphoreSlim(1, 1)
+    Private ReadOnly m_LoadLock As New System.Threading.SemaphoreSlim(1, 1)
     Private m_LoadVersion As Integer
 
     Public Async Function LoadJournalListAsync() As Task
 
         ' Loads run one at a time. A load that a newer request has overtaken is skipped.
-        Dim Version As Integer = Interlocked.Increment(m_LoadVersion)
+        Dim Version As Integer = System.Threading.Interlocked.Increment(m_LoadVersion)
         Await m_LoadLock.WaitAsync()
         Try
-            If Version <> Volatile.Read(m_LoadVersion) Then Return
+            If Version <> System.Threading.Volatile.Read(m_LoadVersion) Then Return
 
             ' Type and status filters are pushed into the collection by their setters before they
             ' start a reload. Only the dates are passed here.
