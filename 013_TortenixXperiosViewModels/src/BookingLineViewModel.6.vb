@@ -193,7 +193,6 @@ Partial Public Class BookingLineViewModel
         Set(ByVal value As Boolean)
             Dim _before As Boolean = (LinkedHireRemission.HasValue)
             Select Case value
-                Case True
                 Case False
                     LinkedHireRemission = Nothing
             End Select
