@@ -243,8 +243,9 @@ Public Class BusManTeacherPayApprovalViewModel
         Dim serverReplyContext As ServerReplyContext
 
         ' Sends every claim in the full list flagged as processed, not only the selected or
-        ' filtered rows. The loop stops at the first failure and returns that reply, so claims
-        ' sent before it stay sent and later ones are not tried.
+        ' filtered rows, except those the server has already accepted. The loop stops at the
+        ' first failure and returns that reply, so claims sent before it stay sent and later ones
+        ' are not tried.
         For Each teacherPayClaimApprovalViewModel As TeacherPayClaim_SelectPayClaimApprovalsViewModel In TeacherPayClaim_SelectPayClaimApprovalsViewModelCollection.VmList.Where(Function(x) x.PayclaimProcessed)
 
             If AcceptedPayClaims.Contains(teacherPayClaimApprovalViewModel) Then Continue For
