@@ -486,7 +486,6 @@ Public ReadOnly Property AbbrvDsc() As String
 				If Me.ItemModel.IsAddedOrModifiedOrDeleted Then
 
 					RepCon = await BeforeUpdateUserCodeAsync()
-					If Not RepCon.Success Then Return RepCon
 
 					' UpdateStages counts the stage before the proxy call, and UpdateProgress
 					' advances after it whether the call succeeded or not.

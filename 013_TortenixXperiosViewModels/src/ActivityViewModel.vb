@@ -1657,7 +1657,6 @@ Partial Public Class ActivityViewModel
             If ItemModel.IsAddedOrModifiedOrDeleted Then
 
                 Result = Await BeforeUpdateUserCodeAsync()
-                If Result.Success = False Then Return Result
                 ' UpdateStages is counted before the proxy call and UpdateProgress after it.
                 ' Progress therefore trails stages by one until the update returns.
                 UpdateStages += 1

@@ -1029,7 +1029,6 @@ Public Class AdvertViewModel
             Dim AdvtProxy As New AdvertProxy(UseMaster, False)
             If Me.ItemModel.IsAddedOrModifiedOrDeleted Then
                 rv = Await BeforeUpdateUserCodeAsync()
-                If Not rv.Success Then Return rv
                 ' UpdateStages is raised before the update and UpdateProgress after it, so this
                 ' save counts as one stage of progress.
                 Me.UpdateStages += 1.0
