@@ -2059,12 +2059,9 @@ Public Class AcademicYearViewModel
 
     Public Overrides Async Function AfterUpdateProcessUserCodeAsync() As Task(Of ServerReplyContext)
 
-        ' A failure from this call is returned. Otherwise the non-working update below supplies
-        ' the result.
-        Dim ServerReplyContext As ServerReplyContext = Await MyBase.AfterUpdateProcessUserCodeAsync()
-        If ServerReplyContext.Success = False Then
-            Return ServerReplyContext
-        End If
+        ' The result of this call is replaced by the non-working update below, which alone is
+        ' returned.
+        Dim ServerReplyContext As ServerReplyContext = Await MyBase.AfterUpdateUserCodeAsync()
 
         'Do Children
         'Update Non Working Times if Academic Year has changed
