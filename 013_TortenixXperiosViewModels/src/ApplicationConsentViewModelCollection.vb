@@ -281,8 +281,9 @@ Public Class ApplicationConsentViewModelCollection
 
                 'Raise Property Change to Update User Interface
                 RaisePropertyChanged("AvailableRequestConnectionLK")
-                ' The lookup list itself is raised too, so bindings on it are refreshed
-                ' along with the filtered list.
+                ' The property name is raised as written, and the lookup list itself too, so
+                ' bindings on them are refreshed along with the filtered list.
+                RaisePropertyChanged("RequestConnectionID_DisplayName")
                 RaisePropertyChanged("RequestConnectionLK")
 
             End If
