@@ -788,9 +788,6 @@ Partial Public Class DepositViewModel
                 If value = False Then
                     prop = Nothing
                     SourceID = prop
-                Else
-                    prop = Nothing
-                    SourceID = prop
                 End If
 
                 RaisePropertyChanged("SourceID_IsChecked")
