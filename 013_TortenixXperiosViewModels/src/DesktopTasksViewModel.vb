@@ -225,7 +225,7 @@ Public Class DesktopTasksViewModel
     Public Sub CreateXperiosTaskTypeCollectionAsync(TaskType As String)
         Try
             ' If XperiosTaskTypesList is Nothing or has no entry for TaskType, this line throws
-            ' before assigning. The catch ignores the exception, so the previous selection stays.
+            ' before assigning. The catch logs the exception and clears the selection.
             ' The registered Type must have a parameterless constructor and derive from
             ' TaskViewModelCollection.
             Me.SelectedTaskViewModelCollection = DirectCast(Activator.CreateInstance(XperiosTaskTypesList.Where(Function(x) x.TaskType = TaskType).FirstOrDefault.Type), Tortenix.Xperios.ViewModels.TaskViewModelCollection)
@@ -236,7 +236,8 @@ Public Class DesktopTasksViewModel
             Me.SelectedTaskViewModelCollection.ComplexViewModel = False
             Me.SelectedTaskViewModelCollection.StartTaskGetList()
         Catch ex As Exception
-            'just ignore
+            XperiosViewModel.LogError(ex, "CreateXperiosTaskTypeCollectionAsync", "")
+            Me.SelectedTaskViewModelCollection = Nothing
         End Try
     End Sub
 
@@ -266,7 +267,7 @@ Public Class DesktopTasksViewModel
         ' Only assemblies already loaded into the domain are scanned. Every concrete class
         ' implementing ITaskViewModelCollection counts as one task list.
         Dim taskCollectionTypes = AppDomain.CurrentDomain.GetAssemblies().
-                                      SelectMany(Function(a) a.GetTypes()).
+                                      SelectMany(Function(a) GetLoadableTypes(a)).
                                       Where(Function(t) GetType(ITaskViewModelCollection).IsAssignableFrom(t) AndAlso Not t.IsInterface AndAlso Not t.IsAbstract)
         Dim RolledUpTaskCount As Integer = 0
         For Each taskCollectionType In taskCollectionTypes
@@ -308,6 +309,15 @@ Public Class DesktopTasksViewModel
         ' The list is assigned only after every count has been awaited, so CurrentTasksVisible
         ' sees nothing partial. No change notification is raised here; ListChanged raises it.
         Me.XperiosTaskTypesList = TaskTypesList
+    End Function
+
+    ''' <summary>Returns the types of an assembly that could be loaded</summary>
+    Private Shared Function GetLoadableTypes(a As System.Reflection.Assembly) As IEnumerable(Of Type)
+        Try
+            Return a.GetTypes()
+        Catch ex As System.Reflection.ReflectionTypeLoadException
+            Return ex.Types.Where(Function(t) t IsNot Nothing)
+        End Try
     End Function
 
 #End Region
