@@ -240,8 +240,8 @@ Public MustInherit Class DialogViewModel
                     DisplayErrorMessage($"Process Menu Request {Param}", ex, True)
                 End Try
             End If
+            Me.ExecutingCommand = False
         End If
-        Me.ExecutingCommand = False
         Return True
     End Function
 
@@ -343,7 +343,13 @@ Public MustInherit Class DialogViewModel
                 Dim RepplyContext As ServerReplyContext = Await Me.OKToSaveAsync()
 
                 If RepplyContext.Success Then
-                    Await MenuBarButtonCommandExecuteAsync("SaveRecord")
+                    ' Reached from the Exit command, ExecutingCommand is already set and the
+                    ' guarded call would skip the save, so the save runs directly.
+                    If Me.ExecutingCommand Then
+                        Await Me.ProcessCommandAsync("SaveRecord")
+                    Else
+                        Await MenuBarButtonCommandExecuteAsync("SaveRecord")
+                    End If
                     Return True
                 Else
                     ' A failed validation keeps the dialog open so the changes are not lost.
