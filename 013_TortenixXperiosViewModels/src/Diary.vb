@@ -410,8 +410,6 @@ Public Class Diary_SelectDiaryByTeacherActivityPlanYearAcademicTermViewModel
 
       If value = False Then
         TaskResult = Nothing
-      Else
-        TaskResult = Nothing
       End If
       RaisePropertyChanged(NameOf(TaskResult_IsChecked))
       RaisePropertyChanged(NameOf(TaskResult_Visible))
