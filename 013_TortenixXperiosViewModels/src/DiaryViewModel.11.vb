@@ -104,7 +104,7 @@ Partial Public Class DiaryViewModel
                 ' lookup view is previewed.
                 Return 1
             End If
-            Return Assessment_AssessmentLK?.Position
+            Return If(Assessment_AssessmentLK?.Position, 0)
         End Get
     End Property
     Public ReadOnly Property Assessment_Position_Label As String
