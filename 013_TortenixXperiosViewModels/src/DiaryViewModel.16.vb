@@ -250,6 +250,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If ViewMode = ViewModeEnum.List Then
+                        If EventDelegate_EventID = Guid.Empty Then Return False
                     End If
                     Return True
                 Case Else
