@@ -127,7 +127,7 @@ Partial Public Class DiaryViewModel
                 Return False
             End If
 
-            Return EventDelegate_EventDelegateLK?.BlockAllCommunication
+            Return If(EventDelegate_EventDelegateLK?.BlockAllCommunication, False)
         End Get
     End Property
 
@@ -301,7 +301,7 @@ Partial Public Class DiaryViewModel
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
-            Return GroupMemberID_GroupMemberLK?.GroupID
+            Return If(GroupMemberID_GroupMemberLK?.GroupID, Guid.Empty)
         End Get
     End Property
 
