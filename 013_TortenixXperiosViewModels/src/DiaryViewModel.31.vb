@@ -23,6 +23,7 @@ Partial Public Class DiaryViewModel
                     Else
                         'LKTeacher does not require authorisation
                         Dim LKTeacherVM = TeacherLK.Where(Function(TeacherVM) TeacherVM.ID = Owner).FirstOrDefault
+                        If LKTeacherVM Is Nothing Then Return ""
                         Return StringExtensions.CombineWithSpace(LKTeacherVM.FirstName, LKTeacherVM.LastName)
                     End If
                 ElseIf ContactCategory = ContactCategoryEnum.PupilGroup Then
