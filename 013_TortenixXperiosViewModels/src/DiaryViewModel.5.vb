@@ -863,7 +863,7 @@ Partial Public Class DiaryViewModel
                 If Success Then
                     RaisePropertyChanged("TeacherID")
                     RaisePropertyChanged("TeacherID_Visible")
-                    RaisePropertyChanged("TeacherID_TeacherIDLK")
+                    RaisePropertyChanged("TeacherID_TeacherLK")
                 End If
                 ItemModel.MarkAsModified()
                 If Me.Attached Then
