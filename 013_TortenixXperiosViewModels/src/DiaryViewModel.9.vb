@@ -350,7 +350,7 @@ Partial Public Class DiaryViewModel
             ' design-mode sample of 1 is non-zero, so read-only visibility does not hide it.
             If Bootstrapper.IsDesignMode Then Return 1
             'lookup version of Item doesn't exist
-            Return ActivityPlanYear_ActivityPlanYearLK?.Quantity
+            Return If(ActivityPlanYear_ActivityPlanYearLK?.Quantity, 0)
         End Get
     End Property
 
@@ -725,7 +725,7 @@ Partial Public Class DiaryViewModel
             ' this field in the designer.
             If Bootstrapper.IsDesignMode Then Return 1
             'lookup version of Item doesn't exist
-            Return ActivityPlanYear_ActivityPlanYearLK?.Term1Sessions
+            Return If(ActivityPlanYear_ActivityPlanYearLK?.Term1Sessions, 0)
         End Get
     End Property
 
@@ -773,7 +773,7 @@ Partial Public Class DiaryViewModel
             ' read-only zero check.
             If Bootstrapper.IsDesignMode Then Return 1
             'lookup version of Item doesn't exist
-            Return ActivityPlanYear_ActivityPlanYearLK?.Term2Sessions
+            Return If(ActivityPlanYear_ActivityPlanYearLK?.Term2Sessions, 0)
         End Get
     End Property
 
@@ -818,7 +818,7 @@ Partial Public Class DiaryViewModel
             ' The design-mode sample is 1, as for the other session counts.
             If Bootstrapper.IsDesignMode Then Return 1
             'lookup version of Item doesn't exist
-            Return ActivityPlanYear_ActivityPlanYearLK?.Term3Sessions
+            Return If(ActivityPlanYear_ActivityPlanYearLK?.Term3Sessions, 0)
         End Get
     End Property
 
