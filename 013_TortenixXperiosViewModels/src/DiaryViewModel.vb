@@ -1127,7 +1127,7 @@ Partial Public Class DiaryViewModel
                 If Me.ChangePropertyValue(Me.ItemModel.CentreID, value, "CentreID") Then
                     Me.RaisePropertyChanged("CentreID")
                     Me.RaisePropertyChanged("CentreID_Visible")
-                    Me.RaisePropertyChanged("CentreID_CentreIDLK")
+                    Me.RaisePropertyChanged("CentreID_CentreLK")
                 End If
 
                 ' Runs even when the centre did not change.
