@@ -43,7 +43,9 @@ Partial Public Class DiaryViewModelCollection
 				If sessionObj.Success Then
 
 					For Each SessionModel In sessionObj.ModelList.Where(Function(x) x.ContactCategory <> 512)
-						Dim NewViewModel = New DiaryViewModel(Me, True, Nothing, New LKDiaryViewModel With {.LKDiaryModel = SessionModel}, False)
+						If Not Me.VmList.Any(Function(m) m.DiaryID = SessionModel.DiaryID) Then
+							Dim NewViewModel = New DiaryViewModel(Me, True, Nothing, New LKDiaryViewModel With {.LKDiaryModel = SessionModel}, False)
+						End If
 					Next
 
 				Else
