@@ -23,7 +23,7 @@ Partial Public Class DiaryViewModelCollection
                             .SelectedActivity = CurrentListViewModel,
                             .TeacherLK = TeacherLK,
                             .TeacherContractLK = TeacherContractLK,
-                            .TaskResultLK = CurrentListViewModel.ActivityPlanViewModel.TaskResultLK}
+                            .TaskResultLK = If(CurrentListViewModel.ActivityPlanViewModel?.TaskResultLK, TaskResultLK)}
 
         ' The entry must be fully loaded before InitEdit, which copies its values into the
         ' edit model.
@@ -192,16 +192,18 @@ Partial Public Class DiaryViewModelCollection
                         .SelectedActivity = CurrentListViewModel,
                         .TeacherLK = TeacherLK,
                         .TeacherContractLK = TeacherContractLK,
-                        .TaskResultLK = CurrentListViewModel.ActivityPlanViewModel.TaskResultLK
+                        .TaskResultLK = If(CurrentListViewModel.ActivityPlanViewModel?.TaskResultLK, TaskResultLK)
                           }
 
                     ' This task is not awaited, so the setter returns before preparation
                     ' finishes; InitEdit runs only after PrepareForEditAsync completes.
+                    Dim SelectedEntry = CurrentListViewModel
+                    Dim EditModel = EditDiaryInfoViewModel
                     Task.Run(
                       Async Function() As Task
-                          Await CurrentListViewModel.PrepareForEditAsync()
+                          Await SelectedEntry.PrepareForEditAsync()
 
-                          EditDiaryInfoViewModel.InitEdit()
+                          EditModel.InitEdit()
                       End Function)
                 End If
             End If
