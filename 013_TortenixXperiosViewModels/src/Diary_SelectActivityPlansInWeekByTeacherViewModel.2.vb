@@ -391,18 +391,16 @@ Public Class Diary_SelectActivityPlansInWeekByTeacherViewModel
             If Bootstrapper.IsDesignMode Then
                 Return CDate("01-Jan-2000")
             ElseIf ItemModel IsNot Nothing Then
-                ' Requires the model's StartDateTime to hold a value; reading .Value on an empty
-                ' nullable throws InvalidOperationException rather than returning Nothing.
-                Return ItemModel.StartDateTime.Value
+                ' An empty model StartDateTime reads as Nothing, the same as a row with no model.
+                Return ItemModel.StartDateTime.GetValueOrDefault()
             Else
                 Return Nothing
             End If
         End Get
         Set(value As Date)
             If ItemModel IsNot Nothing Then
-                ' The old value is read through .Value as well, so setting this property on a
-                ' model whose StartDateTime is empty throws before anything changes.
-                Dim currentValue = ItemModel.StartDateTime.Value
+                ' The old value is read the same way, so an empty StartDateTime reports Nothing.
+                Dim currentValue = ItemModel.StartDateTime.GetValueOrDefault()
                 ' The model field is Date? while this property is Date, so the generic argument
                 ' widens the new value to match the field.
                 If ChangePropertyValue(Of Date?)(ItemModel.StartDateTime, value, NameOf(StartDateTime)) Then RaisePropertyChanged(NameOf(StartDateTime)) : RaisePropertyChanged(NameOf([StartDateTime_Formatted]))
