@@ -338,8 +338,8 @@ End Property
 
 Public ReadOnly Property TeacherID_ToolTip As String
 	Get
-		Dim ToolTip As String = UserDefinedToolTip("ContactID")
-		If ToolTip = "" Then Return "Enter ContactID"
+		Dim ToolTip As String = UserDefinedToolTip(NameOf(TeacherID))
+		If ToolTip = "" Then Return "Enter TeacherID"
 		Return ToolTip
 	End Get
 End Property
