@@ -160,8 +160,6 @@ Public Class Diary_SelectByTeacherAndDateViewModel
             Dim CurrentValue As Boolean = Not ActivityPlanYear Is Nothing
             If value = False Then
                 ActivityPlanYear = Nothing
-            Else
-                ActivityPlanYear = Nothing
             End If
             RaisePropertyChanged("ActivityPlanYear_IsChecked")
             RaisePropertyChanged("ActivityPlanYear_Visible")
@@ -725,8 +723,6 @@ Public Class Diary_SelectByTeacherAndDateViewModel
             Dim CurrentValue As Boolean = Not PupilDiaryID Is Nothing
             If value = False Then
                 PupilDiaryID = Nothing
-            Else
-                PupilDiaryID = Nothing
             End If
             RaisePropertyChanged("PupilDiaryID_IsChecked")
             RaisePropertyChanged("PupilDiaryID_Visible")
@@ -804,8 +800,6 @@ Public Class Diary_SelectByTeacherAndDateViewModel
         Set(value As Boolean)
             Dim CurrentValue As Boolean = Not RegisterKey Is Nothing
             If value = False Then
-                RegisterKey = Nothing
-            Else
                 RegisterKey = Nothing
             End If
             RaisePropertyChanged("RegisterKey_IsChecked")
