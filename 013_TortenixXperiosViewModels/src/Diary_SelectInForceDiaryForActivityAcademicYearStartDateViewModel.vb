@@ -191,7 +191,7 @@ Public Class Diary_SelectInForceDiaryForActivityAcademicYearStartDateViewModel :
     End Get
     Set(value As Boolean)
       Dim Previous_Value As Boolean = ActivityPlanYear.HasValue
-      If value = False Then ActivityPlanYear = Nothing Else ActivityPlanYear = Nothing
+      If value = False Then ActivityPlanYear = Nothing
       ' Reports the check-box change through the same paths as a field edit: its own
       ' notification, a visibility refresh and PropertyModified with the old HasValue state.
       RaisePropertyChanged("ActivityPlanYear_IsChecked")
@@ -332,8 +332,8 @@ Public Class Diary_SelectInForceDiaryForActivityAcademicYearStartDateViewModel :
         Case Is = TortenixCoreEnums.CheckVisibilityEnum.Visibile : Return True
         Case Is = TortenixCoreEnums.CheckVisibilityEnum.AutoHide
           If ViewMode = TortenixCoreEnums.ViewModeEnum.BrowseView Then
-            ' A day number of 0 hides the field in BrowseView.
-            If Me.DayNo = 0 Then Return False Else Return True
+            ' An empty day number or a day number of 0 hides the field in BrowseView.
+            If Me.DayNo.GetValueOrDefault() = 0 Then Return False Else Return True
           Else
             Return True
           End If
