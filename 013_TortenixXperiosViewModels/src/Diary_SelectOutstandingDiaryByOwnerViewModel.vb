@@ -105,13 +105,11 @@ Public Class Diary_SelectOutstandingDiaryByOwnerViewModel
             Dim originalValue As Boolean = Me.AcademicYear.HasValue
             If value = False Then
                 Me.AcademicYear = Nothing
-            Else
-                Me.AcademicYear = Nothing
             End If
             Me.RaisePropertyChanged("AcademicYear_IsChecked")
             Me.RaisePropertyChanged("AcademicYear_Visible")
-            ' This entry is recorded under the _IsChecked name. The AcademicYear setter called
-            ' above has already recorded its own entry, so a single change through this property
+            ' This entry is recorded under the _IsChecked name. The AcademicYear setter, when called
+            ' above, has already recorded its own entry, so a single change through this property
             ' leaves two PropertyModified records.
             MyBase.PropertyModified(Of Boolean)("AcademicYear_IsChecked", originalValue, True)
         End Set
@@ -207,8 +205,6 @@ Public Class Diary_SelectOutstandingDiaryByOwnerViewModel
         Set(value As Boolean)
             Dim originalValue As Boolean = Me.AcademicYearTerm.HasValue
             If value = False Then
-                Me.AcademicYearTerm = Nothing
-            Else
                 Me.AcademicYearTerm = Nothing
             End If
             Me.RaisePropertyChanged("AcademicYearTerm_IsChecked")
@@ -451,8 +447,6 @@ Public Class Diary_SelectOutstandingDiaryByOwnerViewModel
         Set(value As Boolean)
             Dim originalValue As Boolean = Me.ActivityPlanYear.HasValue
             If value = False Then
-                Me.ActivityPlanYear = Nothing
-            Else
                 Me.ActivityPlanYear = Nothing
             End If
             Me.RaisePropertyChanged("ActivityPlanYear_IsChecked")
@@ -704,8 +698,6 @@ Public Class Diary_SelectOutstandingDiaryByOwnerViewModel
             Dim originalValue As Boolean = Me.Assessment.HasValue
             If value = False Then
                 Me.Assessment = Nothing
-            Else
-                Me.Assessment = Nothing
             End If
             Me.RaisePropertyChanged("Assessment_IsChecked")
             Me.RaisePropertyChanged("Assessment_Visible")
@@ -869,8 +861,6 @@ Public Class Diary_SelectOutstandingDiaryByOwnerViewModel
         Set(value As Boolean)
             Dim originalValue As Boolean = Me.CentreID.HasValue
             If value = False Then
-                Me.CentreID = Nothing
-            Else
                 Me.CentreID = Nothing
             End If
             Me.RaisePropertyChanged("CentreID_IsChecked")
@@ -1834,8 +1824,6 @@ Public Class Diary_SelectOutstandingDiaryByOwnerViewModel
             Dim originalValue As Boolean = Me.RegisterKey.HasValue
             If value = False Then
                 Me.RegisterKey = Nothing
-            Else
-                Me.RegisterKey = Nothing
             End If
             Me.RaisePropertyChanged("RegisterKey_IsChecked")
             Me.RaisePropertyChanged("RegisterKey_Visible")
@@ -2066,8 +2054,6 @@ Public Class Diary_SelectOutstandingDiaryByOwnerViewModel
         Set(value As Boolean)
             Dim originalValue As Boolean = Me.SchoolID.HasValue
             If value = False Then
-                Me.SchoolID = Nothing
-            Else
                 Me.SchoolID = Nothing
             End If
             Me.RaisePropertyChanged("SchoolID_IsChecked")
@@ -2524,8 +2510,6 @@ Public Class Diary_SelectOutstandingDiaryByOwnerViewModel
             Dim originalValue As Boolean = Me.TaskResult.HasValue
             If value = False Then
                 Me.TaskResult = Nothing
-            Else
-                Me.TaskResult = Nothing
             End If
             Me.RaisePropertyChanged("TaskResult_IsChecked")
             Me.RaisePropertyChanged("TaskResult_Visible")
@@ -2614,8 +2598,6 @@ Public Class Diary_SelectOutstandingDiaryByOwnerViewModel
         Set(value As Boolean)
             Dim originalValue As Boolean = Me.TeacherID.HasValue
             If value = False Then
-                Me.TeacherID = Nothing
-            Else
                 Me.TeacherID = Nothing
             End If
             Me.RaisePropertyChanged("TeacherID_IsChecked")
@@ -2852,8 +2834,6 @@ Public Class Diary_SelectOutstandingDiaryByOwnerViewModel
             Dim originalValue As Boolean = Me.TuitionApplicant.HasValue
             If value = False Then
                 Me.TuitionApplicant = Nothing
-            Else
-                Me.TuitionApplicant = Nothing
             End If
             Me.RaisePropertyChanged("TuitionApplicant_IsChecked")
             Me.RaisePropertyChanged("TuitionApplicant_Visible")
@@ -2942,8 +2922,6 @@ Public Class Diary_SelectOutstandingDiaryByOwnerViewModel
         Set(value As Boolean)
             Dim originalValue As Boolean = Me.VenueRoom.HasValue
             If value = False Then
-                Me.VenueRoom = Nothing
-            Else
                 Me.VenueRoom = Nothing
             End If
             Me.RaisePropertyChanged("VenueRoom_IsChecked")
