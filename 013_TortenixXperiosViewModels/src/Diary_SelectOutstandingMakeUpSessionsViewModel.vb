@@ -110,8 +110,6 @@ Public Class Diary_SelectOutstandingMakeUpSessionsViewModel
             Dim temp_value As Boolean = Me.ContactID.HasValue
             If value = False Then
                 ContactID = Nothing
-            Else
-                ContactID = Nothing
             End If
             Me.RaisePropertyChanged("ContactID_IsChecked")
             Me.RaisePropertyChanged("ContactID_Visible")
