@@ -182,8 +182,6 @@ Partial Public Class Diary_SelectOutstandingRegisterByTeacherViewModel
             Dim lastValue As Boolean = Me.RegisterKey.HasValue
             If value = False Then
                 Me.RegisterKey = New Nullable(Of Guid)
-            Else
-                Me.RegisterKey = New Nullable(Of Guid)
             End If
             RaisePropertyChanged("RegisterKey_IsChecked")
             RaisePropertyChanged("RegisterKey_Visible")
