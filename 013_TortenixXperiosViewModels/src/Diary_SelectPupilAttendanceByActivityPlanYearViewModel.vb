@@ -493,8 +493,6 @@ Public Class Diary_SelectPupilAttendanceByActivityPlanYearViewModel
             Dim PropertyValue As Boolean = RegisterKey.HasValue
             If value = False Then
                 RegisterKey = Nothing
-            Else
-                RegisterKey = Nothing
             End If
             RaisePropertyChanged("RegisterKey_IsChecked")
             RaisePropertyChanged("RegisterKey_Visible")
@@ -810,10 +808,9 @@ Public Class Diary_SelectPupilAttendanceByActivityPlanYearViewModel
         End Get
         Set(ByVal value As Date)
             If ItemModel IsNot Nothing Then
-                ' The old value is also read through Value. Assigning a start date to a model
-                ' whose StartDateTime is empty therefore throws before any change is made or
-                ' flagged.
-                Dim PropertyValue As Date = ItemModel.StartDateTime.Value
+                ' An empty StartDateTime on the model is read as the default Date, so the old
+                ' value reported for such a row is Date.MinValue.
+                Dim PropertyValue As Date = ItemModel.StartDateTime.GetValueOrDefault()
                 ' The change goes through the nullable type of the model field, while
                 ' PropertyModified below reports the old value as a plain Date.
                 If Me.ChangePropertyValue(Of Date?) _
