@@ -111,8 +111,6 @@ Public Class Diary_SelectRegisterViewModel
             Dim mOldValue As Boolean = ActivityPlanYear.HasValue
             If Not value Then
                 ActivityPlanYear = Nothing
-            Else
-                ActivityPlanYear = Nothing
             End If
             Me.RaisePropertyChanged("ActivityPlanYear_IsChecked")
             Me.RaisePropertyChanged("ActivityPlanYear_Visible")
@@ -238,7 +236,7 @@ Public Class Diary_SelectRegisterViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.CheckValue
                     If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        If FirstSessionNo = 0 Then
+                        If FirstSessionNo.GetValueOrDefault() = 0 Then
                             Return False
                         Else
                             Return True
