@@ -516,8 +516,6 @@ Public Class Diary_SelectSchoolBilledPupilSummaryViewModel
             oldvalue = Assessment IsNot Nothing
             If value = False Then
                 Assessment = Nothing
-            Else
-                Assessment = Nothing
             End If
             RaisePropertyChanged("Assessment_IsChecked")
             RaisePropertyChanged("Assessment_Visible")
@@ -1222,8 +1220,6 @@ Public Class Diary_SelectSchoolBilledPupilSummaryViewModel
             Dim oldvalue As Boolean
             oldvalue = HireID IsNot Nothing
             If value = False Then
-                HireID = Nothing
-            Else
                 HireID = Nothing
             End If
             RaisePropertyChanged("HireID_IsChecked")
@@ -2436,8 +2432,6 @@ Public Class Diary_SelectSchoolBilledPupilSummaryViewModel
             oldvalue = RegisterKey IsNot Nothing
             If value = False Then
                 RegisterKey = Nothing
-            Else
-                RegisterKey = Nothing
             End If
             RaisePropertyChanged("RegisterKey_IsChecked")
             RaisePropertyChanged("RegisterKey_Visible")
@@ -3095,8 +3089,6 @@ Public Class Diary_SelectSchoolBilledPupilSummaryViewModel
             Dim oldvalue As Boolean
             oldvalue = SubjectID IsNot Nothing
             If value = False Then
-                SubjectID = Nothing
-            Else
                 SubjectID = Nothing
             End If
             RaisePropertyChanged("SubjectID_IsChecked")
