@@ -121,7 +121,7 @@ Public Class Diary_SelectTaskResultBreakdownByActivityPlanYearViewModel : Inheri
         Get
             Select Case UserCodeCheckVisibility("LessonCount")
                 Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways
-                    Return False
+                    Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDefault
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.VisibleIndeterminate
@@ -203,7 +203,7 @@ Public Class Diary_SelectTaskResultBreakdownByActivityPlanYearViewModel : Inheri
         Get
             Select Case UserCodeCheckVisibility("TaskResultDsc")
                 Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways
-                    Return False
+                    Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDefault
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.VisibleIndeterminate
