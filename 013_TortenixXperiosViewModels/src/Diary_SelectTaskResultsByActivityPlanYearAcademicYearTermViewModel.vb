@@ -371,10 +371,9 @@ Public Class Diary_SelectTaskResultsByActivityPlanYearAcademicYearTermViewModel
             If Bootstrapper.IsDesignMode Then
                 ReturnValue = CDate("01-Jan-2000")
             ElseIf ItemModel IsNot Nothing Then
-                ' The model keeps the start date as a nullable value, and reading Value requires
-                ' it to be set, so this getter throws when a model exists without a start date.
-                ' DateTime.MinValue is returned only when there is no model at all.
-                ReturnValue = ItemModel.StartDateTime.Value
+                ' The model keeps the start date as a nullable value. DateTime.MinValue is
+                ' returned when the model holds no start date or when there is no model at all.
+                ReturnValue = ItemModel.StartDateTime.GetValueOrDefault(DateTime.MinValue)
             Else
                 ReturnValue = DateTime.MinValue
             End If
@@ -382,10 +381,8 @@ Public Class Diary_SelectTaskResultsByActivityPlanYearAcademicYearTermViewModel
         End Get
         Set(value As DateTime)
             If ItemModel IsNot Nothing Then
-                ' The setter has the same precondition as the getter: the old date is read through
-                ' Value, so the model must already hold a date before the previous value can be
-                ' recorded.
-                Dim OldValue As DateTime = ItemModel.StartDateTime.Value
+                ' As in the getter, a missing old date is recorded as DateTime.MinValue.
+                Dim OldValue As DateTime = ItemModel.StartDateTime.GetValueOrDefault(DateTime.MinValue)
                 ' The type argument widens the non-nullable value to the model's nullable date, so
                 ' both sides of the comparison share one type.
                 If ChangePropertyValue(Of DateTime?)(ItemModel.StartDateTime, value, "StartDateTime") Then
