@@ -391,8 +391,8 @@ Partial Public Class Diary_SelectTeacherLessonsByAcademicYearViewModel
 
     Public Overloads ReadOnly Property VenueID_ToolTip As String
         Get
-            Dim ReturnValue As String = UserDefinedToolTip("ContactID")
-            If ReturnValue = "" Then ReturnValue = "Enter ContactID"
+            Dim ReturnValue As String = UserDefinedToolTip("VenueID")
+            If ReturnValue = "" Then ReturnValue = "Enter VenueID"
             Return ReturnValue
         End Get
     End Property
@@ -462,8 +462,8 @@ Partial Public Class Diary_SelectTeacherLessonsByAcademicYearViewModel
 
     Public Overloads ReadOnly Property VenueName_ToolTip As String
         Get
-            Dim ReturnValue As String = UserDefinedToolTip("ContactName")
-            If ReturnValue = "" Then ReturnValue = "Enter ContactName"
+            Dim ReturnValue As String = UserDefinedToolTip("VenueName")
+            If ReturnValue = "" Then ReturnValue = "Enter VenueName"
             Return ReturnValue
         End Get
     End Property
