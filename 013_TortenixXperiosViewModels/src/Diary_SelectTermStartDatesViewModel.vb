@@ -231,8 +231,6 @@ Public Class Diary_SelectTermStartDatesViewModel
             Dim oldValue = ActivityPlanYear.HasValue
             If value <> True Then
                 ActivityPlanYear = New Nullable(Of Guid)
-            Else
-                ActivityPlanYear = New Nullable(Of Guid)
             End If
             Me.RaisePropertyChanged(NameOf(ActivityPlanYear_IsChecked))
             Me.RaisePropertyChanged(NameOf(ActivityPlanYear_Visible))
