@@ -122,7 +122,7 @@ Public Class Diary_SelectTermStartSessionNoByActivityPlanYearViewModel
                     ' In Browse mode a session number of 0 hides the field. In any other mode
                     ' the field stays visible.
                     If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        Select Case SessionNo
+                        Select Case SessionNo.GetValueOrDefault()
                             Case Is = Nothing
                                 Return False
                             Case Is = 0
