@@ -280,8 +280,8 @@ Public Class Diary_SelectUnconfirmedLessonsByTeacherViewModel
 
   Public ReadOnly Property VenueName_ToolTip As String
     Get
-      Dim theToolTip = UserDefinedToolTip("ContactName")
-      If theToolTip = "" Then theToolTip = "Enter ContactName"
+      Dim theToolTip = UserDefinedToolTip("VenueName")
+      If theToolTip = "" Then theToolTip = "Enter VenueName"
       Return theToolTip
     End Get
   End Property
