@@ -508,7 +508,7 @@ Public Class DisabilityViewModel
 			Dim LKDisabilityViewModel As LKDisabilityViewModel = Nothing
 
 			'GS-916 Update Data With Dependents, The lookup record will already have been removed while warn user to close record (if is is open)
-			If LKDisabilityViewModelCollection IsNot Nothing Then
+			If LKDisabilityViewModelCollection IsNot Nothing AndAlso LKDisabilityViewModelCollection.VMLK IsNot Nothing Then
 				LKDisabilityViewModel = LKDisabilityViewModelCollection.VMLK.Where(Function(m) m.ID = Me.Disability).FirstOrDefault
 
 				If LKDisabilityViewModel IsNot Nothing Then
