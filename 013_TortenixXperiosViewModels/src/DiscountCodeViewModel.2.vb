@@ -1002,7 +1002,7 @@ Partial Public Class DiscountCodeViewModel
         Get
             If Bootstrapper.IsDesignMode _
             Then Return Guid.Parse("00000000-0000-0000-0000-000000000000") _
-            Else Return Audition_AuditionLK?.ServiceType
+            Else Return If(Audition_AuditionLK?.ServiceType, Guid.Empty)
         End Get
     End Property
 
