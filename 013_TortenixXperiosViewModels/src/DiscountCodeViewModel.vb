@@ -1006,7 +1006,7 @@ Partial Public Class DiscountCodeViewModel : Inherits RecordCardBaseViewModel(Of
                 If ChangePropertyValue(ItemModel.EventID, value, "EventID") = True Then
                     RaisePropertyChanged("EventID")
                     RaisePropertyChanged("EventID_Visible")
-                    RaisePropertyChanged("EventID_EventIDLK")
+                    RaisePropertyChanged("EventID_EventLK")
                 End If
                 PropertyModified(Of Nullable(Of Guid))("EventID", oldval, True)
             End If
