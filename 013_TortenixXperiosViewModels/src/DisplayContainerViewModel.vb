@@ -82,8 +82,8 @@ Public Class DisplayContainerViewModel
     Public ReadOnly Property Title As String
         Get
             ' The record card test comes before the dialog test, so a view model implementing both
-            ' takes its title from ItemTypeDsc. ChildViewModel must be set, because GetType is
-            ' called on it directly.
+            ' takes its title from ItemTypeDsc. With no ChildViewModel the title is empty.
+            If ChildViewModel Is Nothing Then Return ""
             If GetType(IRecordCardBaseViewModel).IsAssignableFrom(ChildViewModel.GetType()) Then
                 Return CType(ChildViewModel, IRecordCardBaseViewModel).ItemTypeDsc
             ElseIf GetType(IDialogViewModel).IsAssignableFrom(ChildViewModel.GetType()) Then
@@ -106,6 +106,7 @@ Public Class DisplayContainerViewModel
         Get
             ' Uses the same type order as Title, so the icon and the title always come from the
             ' same branch.
+            If ChildViewModel Is Nothing Then Return ""
             If GetType(IRecordCardBaseViewModel).IsAssignableFrom(ChildViewModel.GetType()) Then
                 Return CType(ChildViewModel, IRecordCardBaseViewModel)?.MenuItem?.ItemIconName
             ElseIf GetType(IDialogViewModel).IsAssignableFrom(ChildViewModel.GetType()) Then
@@ -204,8 +205,8 @@ Public Class DisplayContainerViewModel
     End Property
 
     Public Sub Closing() Implements IContainerViewModel.Closing
-        ' Requires a main panel with a view model.
-        ChildViewModel.ContainerClosing()
+        ' Does nothing without a main panel view model.
+        ChildViewModel?.ContainerClosing()
     End Sub
     ''' <summary>
     ''' The order matters. The fly-in goes first, then the details are cleared while the view model
@@ -284,9 +285,10 @@ Public Class DisplayContainerViewModel
 
     Public Async Function SelectRecordCardAsync() As Task(Of ServerReplyContext)
         ' Returns without rebuilding when the shown record card already belongs to the current
-        ' lookup row. This check reads CurrentLKModel.ID without a null check.
+        ' lookup row. This check applies only when a current lookup row exists.
         If RecordCardViewModel IsNot Nothing AndAlso
                 RecordCardViewModel.LKViewModel IsNot Nothing AndAlso
+                LKViewModelCollection?.CurrentLKModel IsNot Nothing AndAlso
                 RecordCardViewModel.LKViewModel.ID = LKViewModelCollection.CurrentLKModel.ID Then
             Return New ServerReplyContext
         End If
@@ -371,10 +373,12 @@ Public Class DisplayContainerViewModel
             NewRcViewModel.DefineDependantViewModels()
             Dim RcView As Object = CType(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).GetMenuItemRecordCardView(MenuItem.ItemClass)
 
-            ' Leaving here means PopoutWindow is never called, so no popout window is opened in
-            ' this case.
+            ' Without a record card view this container is not refilled, but the moved content
+            ' is still shown in its popout window.
             If RcView Is Nothing Then
                 '' No record card view
+                CType(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).PopoutWindow(NewDisplayContainerViewModel)
+                NewDisplayContainerViewModel.ChildViewModel.ToolbarCoordinator.RefreshToolbarOnce()
                 Exit Function
             End If
 
