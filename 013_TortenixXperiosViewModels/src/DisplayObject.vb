@@ -25,8 +25,8 @@ Public Class DisplayObject
         End Get
         Set(ByVal Value As DisplayObjectTypeEnum)
             ' PropertyChanged and SetModified follow only when ChangePropertyValue reports a
-            ' change, so assigning the current value again is silent. Every setter below uses
-            ' this pattern except HorizontalAlignment.
+            ' change, so assigning the current value again is silent. Every setter below does
+            ' the same; HorizontalAlignment compares the field itself.
             If Me.ChangePropertyValue(m_DisplayObjectType, Value) Then
                 RaisePropertyChanged("DisplayObjectType")
                 SetModified()
@@ -76,9 +76,12 @@ Public Class DisplayObject
             Return m_HorizontalAlignment
         End Get
         Set(ByVal Value As HorizontalAlignmentEnum)
-            ' The field is written directly, so a change here raises no PropertyChanged and
-            ' does not mark the object modified.
-            m_HorizontalAlignment = Value
+            ' A change here raises PropertyChanged and marks the object modified.
+            If m_HorizontalAlignment <> Value Then
+                m_HorizontalAlignment = Value
+                RaisePropertyChanged("HorizontalAlignment")
+                SetModified()
+            End If
         End Set
     End Property
 
