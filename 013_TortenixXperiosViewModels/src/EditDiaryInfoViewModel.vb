@@ -166,7 +166,7 @@ Public Class EditDiaryInfoViewModel
             If ScheduledTime Is Nothing Then
                 Return ""
             Else
-                Dim ScheduledTimeLocal = ScheduledTime.Value.ToLocalTime
+                Dim ScheduledTimeLocal = ScheduledTime.Value
                 Return ScheduledTimeLocal.ToString("hh:mm tt")
             End If
         End Get
@@ -280,7 +280,7 @@ Public Class EditDiaryInfoViewModel
         End Get
         Set(value As Integer)
             If Me.Duration \ 60 <> value Then
-                Me.Duration = value * 60
+                Me.Duration = value * 60 + (Me.Duration Mod 60)
                 RaisePropertyChanged("DurationHours")
             End If
         End Set
@@ -849,7 +849,7 @@ Public Class EditDiaryInfoViewModel
 
             'Make up note
             If Me.SelectedActivity.MakeUp Then
-                Me.MakeUpDate = Me.SelectedActivity.StartDateTime.Value
+                Me.MakeUpDate = DateTime.SpecifyKind(Me.SelectedActivity.StartDateTime.Value, DateTimeKind.Utc).ToLocalTime.Date
             End If
 
             'Task Result
