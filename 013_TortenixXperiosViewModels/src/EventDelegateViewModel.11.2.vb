@@ -9,8 +9,7 @@ Partial Public Class EventDelegateViewModel
 #Region "PupilArchive"
 
     ''' <summary>
-    ''' Archive flags come from the booking contact. They read as False when the contact is missing
-    ''' only to the extent the Nullable conversion allows.
+    ''' Archive flags come from the booking contact. They read as False when the contact is missing.
     ''' </summary>
     <VSEditor("", "PupilArchive")>
     Public ReadOnly Property Booker_PupilArchive As Boolean
@@ -18,7 +17,7 @@ Partial Public Class EventDelegateViewModel
             ' Design mode returns fixed sample values so the designer can render without a
             ' database or a loaded contact.
             If Bootstrapper.IsDesignMode Then Return False
-            Return Booker_ContactLK?.PupilArchive
+            Return If(Booker_ContactLK?.PupilArchive, False)
         End Get
     End Property
 
@@ -65,7 +64,7 @@ Partial Public Class EventDelegateViewModel
     Public ReadOnly Property Booker_RepairerArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Booker_ContactLK?.RepairerArchive
+            Return If(Booker_ContactLK?.RepairerArchive, False)
         End Get
     End Property
 
@@ -103,7 +102,7 @@ Partial Public Class EventDelegateViewModel
     Public ReadOnly Property Booker_CustomerArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Booker_ContactLK?.CustomerArchive
+            Return If(Booker_ContactLK?.CustomerArchive, False)
         End Get
     End Property
 
@@ -187,7 +186,7 @@ Partial Public Class EventDelegateViewModel
             ' The design-time value is non-zero so the field is not hidden by the zero check
             ' below.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Booker_ContactLK?.CustomerNo
+            Return If(Booker_ContactLK?.CustomerNo, 0)
         End Get
     End Property
 
