@@ -53,8 +53,9 @@ Partial Public Class EventDelegateViewModel
 			' check at the top.
 			If Me.m_DiscountCodeID_DiscountCodeLK IsNot Nothing Then
 				If Me.m_DiscountCodeID_DiscountCodeLK.ID <> Me.DiscountCodeID Then
-					'Do nothing.  this value is not what is currently kept in the m_DiscountCodeID_DiscountCodeLK
+					'Clear the cache.  this value is not what is currently kept in the m_DiscountCodeID_DiscountCodeLK
 					'Therefore, it is old and need to be updated.
+					Me.m_DiscountCodeID_DiscountCodeLK = Nothing
 				Else
 					'Return already saved value.  no need to process the looping.
 					Return Me.m_DiscountCodeID_DiscountCodeLK
@@ -160,7 +161,7 @@ Partial Public Class EventDelegateViewModel
 			' The design-time sample is 1, which is non-zero, so the field stays visible under
 			' the default view-mode rule.
 			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
-			Return Me.DiscountCodeID_DiscountCodeLK?.DiscountCodeValue
+			Return If(Me.DiscountCodeID_DiscountCodeLK?.DiscountCodeValue, 0)
 		End Get
 	End Property
 	''' <summary>
@@ -224,7 +225,7 @@ Partial Public Class EventDelegateViewModel
 	Public ReadOnly Property DiscountCodeID_NoOfUses As Integer
 		Get
 			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
-			Return Me.DiscountCodeID_DiscountCodeLK?.NoOfUses
+			Return If(Me.DiscountCodeID_DiscountCodeLK?.NoOfUses, 0)
 		End Get
 	End Property
 	''' <summary>
@@ -273,7 +274,7 @@ Partial Public Class EventDelegateViewModel
 	Public ReadOnly Property DiscountCodeID_NoUsed As Integer
 		Get
 			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
-			Return Me.DiscountCodeID_DiscountCodeLK?.NoUsed
+			Return If(Me.DiscountCodeID_DiscountCodeLK?.NoUsed, 0)
 		End Get
 	End Property
 	''' <summary>
