@@ -242,9 +242,9 @@ Partial Public Class EventDelegateViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                ' With no pupil loaded, ?. yields Nothing, which is then returned through this
-                ' Boolean property.
-                Return Me.PupilID_PupilLK?.YoungCarer
+                ' With no pupil loaded, ?. yields Nothing, which this Boolean property returns as
+                ' False.
+                Return If(Me.PupilID_PupilLK?.YoungCarer, False)
             End If
         End Get
     End Property
