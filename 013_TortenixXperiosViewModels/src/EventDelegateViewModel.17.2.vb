@@ -66,6 +66,7 @@ Partial Public Class EventDelegateViewModel
             ' The cached item is reused only while its ID still equals EventID. Changing
             ' EventID directly therefore triggers a new linear search on the next read.
             If (m_EventID_EventLK Is Nothing) OrElse (m_EventID_EventLK.ID <> EventID) Then
+                m_EventID_EventLK = Nothing
                 If (ParentCollection IsNot Nothing) Then
                     ' This is a linear scan that stops at the first matching ID, so if the
                     ' list holds duplicate IDs the earliest entry wins.
