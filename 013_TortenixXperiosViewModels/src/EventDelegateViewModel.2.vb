@@ -488,10 +488,9 @@ Partial Public Class EventDelegateViewModel
         End Get
         Set(value As Guid)
             If Not ItemModel Is Nothing Then
-                ' This has the same precondition as the getter. An empty model EventID throws
-                ' here, before ChangePropertyValue runs, so the edit is neither applied,
-                ' flagged nor logged.
-                Dim oldValue = CType(ItemModel, EventDelegateModel).EventID.Value
+                ' Unlike the getter, an empty model EventID is read here as the default Guid,
+                ' so an event can still be assigned to a new record.
+                Dim oldValue = CType(ItemModel, EventDelegateModel).EventID.GetValueOrDefault()
                 ' The Guid argument widens to Nullable(Of Guid) to match the model field.
                 ' PropertyModified below still records the old value as a plain Guid.
                 If ChangePropertyValue(Of Nullable(Of Guid))(CType(ItemModel, EventDelegateModel).EventID, value, "EventID") Then
