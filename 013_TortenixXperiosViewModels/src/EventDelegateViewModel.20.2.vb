@@ -297,6 +297,7 @@ Partial Public Class EventDelegateViewModel
       ' The cached record is reused only while its ID still matches InterestSource, so changing
       ' the ID makes the next read search the lookup list again.
       If m_InterestSource_InterestSourceLK Is Nothing OrElse m_InterestSource_InterestSourceLK.ID <> InterestSource Then
+        m_InterestSource_InterestSourceLK = Nothing
         If ParentCollection IsNot Nothing Then
           ' The first item with a matching ID wins if the list holds duplicates.
           For Each Item In ParentCollection.InterestSourceLK
@@ -445,6 +446,7 @@ Partial Public Class EventDelegateViewModel
       ' The cache is reused only while its ID matches LeaveReason, and any other ID forces a new
       ' search.
       If m_LeaveReason_LeaveReasonLK Is Nothing OrElse m_LeaveReason_LeaveReasonLK.ID <> LeaveReason Then
+        m_LeaveReason_LeaveReasonLK = Nothing
         If ParentCollection IsNot Nothing Then
           For Each Item In ParentCollection.LeaveReasonLK
             If Item.ID = LeaveReason Then
