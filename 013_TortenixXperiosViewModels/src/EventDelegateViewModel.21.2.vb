@@ -239,6 +239,7 @@ Partial Public Class EventDelegateViewModel
                     ' The parent collection's shared TortenixFormLK list takes precedence over
                     ' this record's own list. The first entry with a matching ID wins and
                     ' becomes the cache.
+                    m_AdditionalInformationForm_TortenixFormLK = Nothing
                     If ParentCollection IsNot Nothing Then
                         For Each lItem In ParentCollection.TortenixFormLK
                             lID = lItem.ID
@@ -257,8 +258,7 @@ Partial Public Class EventDelegateViewModel
                         Next
                     End If
                 End If
-' If neither list has a matching ID, whatever was cached before is returned unchanged, so the
-' result can be a lookup whose ID differs from AdditionalInformationForm.
+' If neither list has a matching ID, the cache is cleared and Nothing is returned.
 Found:
                 Return m_AdditionalInformationForm_TortenixFormLK
             Else
