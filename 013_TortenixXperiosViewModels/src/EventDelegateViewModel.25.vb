@@ -281,6 +281,7 @@ Public Partial Class EventDelegateViewModel
                     ' Each scan stops at the first match, so with duplicate IDs the earliest entry
                     ' wins.
                     If m_Remission_RemissionLK Is Nothing OrElse m_Remission_RemissionLK.ID <> Remission Then
+                        m_Remission_RemissionLK = Nothing
                         If ParentCollection IsNot Nothing Then
                             For Each lItem In ParentCollection.RemissionLK
                                 If lItem.ID = Remission Then m_Remission_RemissionLK = lItem : Exit For
