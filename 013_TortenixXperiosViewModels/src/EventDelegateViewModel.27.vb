@@ -59,6 +59,7 @@ ScanTheList:
 
                             ' This is a linear scan. If the list holds the same ID twice, the
                             ' first entry wins and is cached.
+                            Me.m_Subsidy_SubsidyLK = Nothing
                             For Each item In viewmodels
                                 uid = item.ID
                                 If uid = Me.Subsidy Then
@@ -841,6 +842,7 @@ ScanTheList:
                             End If
 
                             ' The first entry with a matching ID wins and is cached.
+                            Me.m_VATCode_VATCodeLK = Nothing
                             For Each item In viewmodels
                                 uid = item.ID
                                 If uid = Me.VATCode Then
