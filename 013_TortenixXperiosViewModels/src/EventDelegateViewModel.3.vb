@@ -605,15 +605,18 @@ Partial Public Class EventDelegateViewModel
         ' through EventModel_Template_View. When ActivityType is Nothing the second branch is
         ' taken. Both helpers are created detached, so they are never added to the parent's
         ' VmList.
+        Dim LoadReply As ServerReplyContext
         If ActivityType IsNot Nothing AndAlso ActivityType.Id = PupilActivityTypeEnum.EventTemplate Then
             ' try to load event template.
             Dim Context As ServerReplyContext = Await New EventTemplateViewModel(Me.ParentCollection, False, Me.ItemModel, Me.LKViewModel, True).GetItemAsync(IncludeDependantsMask)
             ' The reply entity replaces ItemModel. If the server returns no entity, ItemModel
             ' becomes Nothing, which is why the steps below use null-conditional calls.
             Me.ItemModel = Context.replyentity
+            LoadReply = Context
         Else
             Dim Context As ServerReplyContext = Await New EventModel_Template_View(Me.ParentCollection, False, Me.ItemModel, Me.LKViewModel, True).GetItemAsync(IncludeDependantsMask)
             Me.ItemModel = Context.replyentity
+            LoadReply = Context
         End If
 
         ' Linked tables load before the modified flags are cleared. Any change they make to the
@@ -622,8 +625,9 @@ Partial Public Class EventDelegateViewModel
         Me.ItemModel?.ClearModified()
         Me.ModifiedItemModel = Nothing
         Me.ItemModel?.MarkAsUnmodified()
-        ' The reply always reports success and carries this view model, not the entity, whatever
-        ' the inner server reply contained.
+        ' A failed load returns the server's failing reply with its error. Otherwise the reply
+        ' reports success and carries this view model, not the entity.
+        If Not LoadReply.Success Then Return LoadReply
         Return New ServerReplyContext(True, "", Me)
     End Function
 #End Region
