@@ -102,7 +102,7 @@ Partial Public Class EventDelegateViewModel
                     Case 2 : m_Result = "Debtor"
                     Case 256 : m_Result = "ParentGuardian"
                     Case 32 : m_Result = "Teacher"
-                    Case 32768 : m_Result = "XperiosTeacher"
+                    Case 32768 : m_Result = "XperiosCustomer"
                     Case 4 : m_Result = "Crediror"
                     Case 512 : m_Result = "Pupil"
                     Case 64 : m_Result = "Booker"
