@@ -929,7 +929,9 @@ Partial Public Class EventDelegateViewModel
                 ' and a two-digit year. The designer date becomes "01-Jan-00" under an English
                 ' UI culture. The month name follows the interface language, not
                 ' CurrentCulture.
-                strFormattedValue = String.Format(Globalization.CultureInfo.CurrentUICulture, "{0:dd-MMM-yy}", Booker_CreatedDate)
+                If Bootstrapper.IsDesignMode OrElse (Booker_ContactLK?.CreatedDate).HasValue Then
+                    strFormattedValue = String.Format(Globalization.CultureInfo.CurrentUICulture, "{0:dd-MMM-yy}", Booker_CreatedDate)
+                End If
             End If
             Return strFormattedValue
         End Get
