@@ -285,8 +285,6 @@ Partial Public Class EventDelegate_SelectByContactViewModel
             Dim OldValue As Boolean = Booker.HasValue
             If value = False Then
                 Booker = Nothing
-            Else
-                Booker = Nothing
             End If
             RaisePropertyChanged("Booker_IsChecked")
             RaisePropertyChanged("Booker_Visible")
@@ -589,8 +587,6 @@ Partial Public Class EventDelegate_SelectByContactViewModel
         Set(ByVal value As Boolean)
             Dim OldValue As Boolean = Debtor.HasValue
             If value = False Then
-                Debtor = Nothing
-            Else
                 Debtor = Nothing
             End If
             RaisePropertyChanged("Debtor_IsChecked")
@@ -1449,8 +1445,6 @@ Partial Public Class EventDelegate_SelectByContactViewModel
         Set(ByVal value As Boolean)
             Dim OldValue As Boolean = PupilID.HasValue
             If value = False Then
-                PupilID = Nothing
-            Else
                 PupilID = Nothing
             End If
             RaisePropertyChanged("PupilID_IsChecked")
