@@ -1064,6 +1064,9 @@ Public Property DiscountCodeValue_IsChecked() As Boolean
     Set(ByVal value As Boolean)
         Dim OldValue As Boolean = Me.DiscountCodeValue.HasValue
 
+        If value = False Then
+            Me.DiscountCodeValue = Nothing
+        End If
         Me.RaisePropertyChanged("DiscountCodeValue_IsChecked") : Me.RaisePropertyChanged("DiscountCodeValue_Visible")
 
         Me.PropertyModified("DiscountCodeValue_IsChecked", OldValue)
