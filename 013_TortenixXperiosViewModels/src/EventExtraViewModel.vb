@@ -987,7 +987,7 @@ Public Partial Class EventExtraViewModel
         Get
             ' Design mode returns 10 so the formatted type shows "Asset" in the designer.
             If Bootstrapper.IsDesignMode Then Return 10
-            Return LedgerCode_LedgerCodeLK?.LedgerCodeType
+            Return If(LedgerCode_LedgerCodeLK?.LedgerCodeType, 0)
         End Get
     End Property
 
@@ -1131,7 +1131,7 @@ Public Partial Class EventExtraViewModel
     <VSEditor("tblVATCode", "VATRate")> Public ReadOnly Property VATCode_VATRate() As Single
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return VATCode_VATCodeLK?.VATRate
+            Return If(VATCode_VATCodeLK?.VATRate, 0.0F)
         End Get
     End Property
 
