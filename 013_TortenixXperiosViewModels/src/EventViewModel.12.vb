@@ -112,7 +112,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.Requires2ndContact
+                Return If(Me.ServiceType_ServiceTypeLK?.Requires2ndContact, False)
             End If
         End Get
     End Property
@@ -154,7 +154,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.RequiresDoctorDetails
+                Return If(Me.ServiceType_ServiceTypeLK?.RequiresDoctorDetails, False)
             End If
         End Get
     End Property
@@ -194,7 +194,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.AutoGenerateCredits
+                Return If(Me.ServiceType_ServiceTypeLK?.AutoGenerateCredits, False)
             End If
         End Get
     End Property
@@ -236,7 +236,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.ServiceType_ServiceTypeLK?.PupilAbsentSessionsEmailsTrigger
+                Return If(Me.ServiceType_ServiceTypeLK?.PupilAbsentSessionsEmailsTrigger, CByte(0))
             End If
         End Get
     End Property
@@ -278,7 +278,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.ServiceType_ServiceTypeLK?.PupilAbsentSessionsMax
+                Return If(Me.ServiceType_ServiceTypeLK?.PupilAbsentSessionsMax, CByte(0))
             End If
         End Get
     End Property
@@ -320,7 +320,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.RequestDOBIfAdult
+                Return If(Me.ServiceType_ServiceTypeLK?.RequestDOBIfAdult, False)
             End If
         End Get
     End Property
@@ -514,7 +514,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.SendServiceRequestAndChangeEmail
+                Return If(Me.ServiceType_ServiceTypeLK?.SendServiceRequestAndChangeEmail, False)
             End If
         End Get
     End Property
@@ -554,7 +554,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.AllowRequestWithdrawal
+                Return If(Me.ServiceType_ServiceTypeLK?.AllowRequestWithdrawal, False)
             End If
         End Get
     End Property
@@ -594,7 +594,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.AllowRequestModification
+                Return If(Me.ServiceType_ServiceTypeLK?.AllowRequestModification, False)
             End If
         End Get
     End Property
@@ -634,7 +634,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.SLABased
+                Return If(Me.ServiceType_ServiceTypeLK?.SLABased, False)
             End If
         End Get
     End Property
@@ -786,7 +786,7 @@ Partial Public Class EventViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.ProgressActivitiesToNewActivityPlan
+                Return If(Me.ServiceType_ServiceTypeLK?.ProgressActivitiesToNewActivityPlan, False)
             End If
         End Get
     End Property
