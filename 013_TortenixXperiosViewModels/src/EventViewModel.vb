@@ -590,7 +590,7 @@ Partial Public Class EventViewModel : Inherits RecordCardBaseViewModel(Of EventM
                 If ChangePropertyValue(Of Nullable(Of Guid))(ItemModel.AdditionalInformationForm, value, "AdditionalInformationForm") Then
                     RaisePropertyChanged("AdditionalInformationForm")
                     RaisePropertyChanged("AdditionalInformationForm_Visible")
-                    RaisePropertyChanged("AdditionalInformationForm_AdditionalInformationFormLK")
+                    RaisePropertyChanged("AdditionalInformationForm_TortenixFormLK")
                 End If
                 PropertyModified("AdditionalInformationForm", bOldValue, True)
             End If
