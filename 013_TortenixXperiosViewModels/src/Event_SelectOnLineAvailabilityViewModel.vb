@@ -106,8 +106,6 @@ Public Class Event_SelectOnLineAvailabilityViewModel
             Dim OldVal As Boolean = ActivityLevel.HasValue
             If value = False Then
                 ActivityLevel = Nothing
-            Else
-                ActivityLevel = Nothing
             End If
             ' The checked state is derived from ActivityLevel.HasValue, so it and the
             ' value-dependent visibility are re-raised after the assignment.
@@ -210,8 +208,6 @@ Public Class Event_SelectOnLineAvailabilityViewModel
             ' Records the previous checked state for PropertyModified.
             Dim OldVal As Boolean = ActivitySection.HasValue
             If value = False Then
-                ActivitySection = Nothing
-            Else
                 ActivitySection = Nothing
             End If
             ' Both the checked state and the value-dependent visibility are re-raised after the
