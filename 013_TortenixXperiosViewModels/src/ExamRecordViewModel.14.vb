@@ -125,7 +125,7 @@ Partial Public Class ExamRecordViewModel
             If Bootstrapper.IsDesignMode Then Return False
             ' Design mode returns False, so the designer shows an unticked value without reading
             ' the lookup.
-            Return Me.TeacherID_TeacherLK?.VisionModerator
+            Return If(Me.TeacherID_TeacherLK?.VisionModerator, False)
         End Get
     End Property
 
@@ -173,7 +173,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property TeacherID_VisionAdministrator As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Me.TeacherID_TeacherLK?.VisionAdministrator
+            Return If(Me.TeacherID_TeacherLK?.VisionAdministrator, False)
         End Get
     End Property
 
@@ -667,7 +667,7 @@ Partial Public Class ExamRecordViewModel
             ' The integer carries category flags combined bitwise, so 0 means no category is set
             ' and the formatted text has no names. Design mode returns 0, so in the designer this
             ' field shows no names and is hidden in View mode.
-            Return Me.TeacherID_TeacherLK?.EWCRegistrationCategory
+            Return If(Me.TeacherID_TeacherLK?.EWCRegistrationCategory, 0)
         End Get
     End Property
 
