@@ -335,7 +335,7 @@ Partial Public Class ExamRecordViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return ExamSessionApplicant_ExamSessionApplicantLK?.Bursary1Amt
+                Return If(ExamSessionApplicant_ExamSessionApplicantLK?.Bursary1Amt, 0D)
             End If
         End Get
     End Property
@@ -415,7 +415,7 @@ Partial Public Class ExamRecordViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return ExamSessionApplicant_ExamSessionApplicantLK?.Bursary2Amt
+                Return If(ExamSessionApplicant_ExamSessionApplicantLK?.Bursary2Amt, 0D)
             End If
         End Get
     End Property
