@@ -26,12 +26,12 @@ Partial Public Class ExamRecordViewModelCollection
         Next
 
         With Me
-            'OK lets get a list of models we need to add or update
-            Dim AddOrUpdateList = (From x In Me.VmList Where x.ItemModel.WasAddedOrModified Select x.ItemModel).ToList
+            'OK lets get a list of models we need to add, update or delete
+            Dim AddOrUpdateList = (From x In Me.VmList Where x.ItemModel.WasAddedOrModified OrElse x.ItemModel.IsDeleted Select x.ItemModel).ToList
 
             'if we have at least 1 model in the list then we will update
             If AddOrUpdateList.Count > 0 Then
-                ' All added or modified models go in one call. On failure nothing after it runs,
+                ' All added, modified or deleted models go in one call. On failure nothing after it runs,
                 ' including lookups and syncing.
                 CTS = Await Proxy.UpdateExamRecordModelListAsync(AddOrUpdateList)
                 If Not CTS.Success Then Return CTS
@@ -93,9 +93,8 @@ Partial Public Class ExamRecordViewModelCollection
                     If Not CTS.Success Then Return CTS
                 End If
 
-                ' This sits inside the add-or-update block, so when no record was added or
-                ' modified, deletions are not sent for syncing and the after-update model code
-                ' does not run.
+                ' This sits inside the update block, so it and the after-update model code
+                ' run only when a record was added, modified or deleted.
                 If SyncDeleteList.Count > 0 Then
                     CTS = Await Proxy.DeleteExamRecordListToSyncAsync(True, SyncDeleteList)
                     If Not CTS.Success Then Return CTS
@@ -108,7 +107,7 @@ Partial Public Class ExamRecordViewModelCollection
                     If Not CTS.Success Then Return CTS
                 Next
 
-                ' Progress goes up by one per list, and only when something was added or updated.
+                ' Progress goes up by one per list, and only when something was added, updated or deleted.
                 If .RootViewModel IsNot Nothing Then .RootViewModel.UpdateProgress += 1
             End If
         End With
