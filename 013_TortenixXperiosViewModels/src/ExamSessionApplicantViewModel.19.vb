@@ -74,19 +74,22 @@ Partial Public Class ExamSessionApplicantViewModel
         End Get
     End Property
     Private m_ExamDetails_IsExpanded As Boolean
+    Private m_ExamGradeLookupLoadTask As Task
     Public Property ExamDetails_IsExpanded As Boolean
         Get
             Return m_ExamDetails_IsExpanded
         End Get
         Set(value As Boolean)
             ' Any change, including collapsing, starts the grade lookup load on a background task
-            ' without awaiting it. After the first successful load the call returns at once, so
-            ' only the first change fetches anything.
+            ' without awaiting it, unless a load is still running. After the first successful load
+            ' the call returns at once, so only the first change fetches anything.
             If ChangePropertyValue(m_ExamDetails_IsExpanded, value) Then
                 RaisePropertyChanged("ExamDetails_IsExpanded")
-                Task.Run(Async Function()
-                             Await LoadExamSessionExamGradeLookupAsync()
-                         End Function)
+                If m_ExamGradeLookupLoadTask Is Nothing OrElse m_ExamGradeLookupLoadTask.IsCompleted Then
+                    m_ExamGradeLookupLoadTask = Task.Run(Async Function()
+                                                             Await LoadExamSessionExamGradeLookupAsync()
+                                                         End Function)
+                End If
             End If
         End Set
     End Property
@@ -115,7 +118,7 @@ Partial Public Class ExamSessionApplicantViewModel
     End Property
     Public ReadOnly Property SelectedLKExamSessionGradeViewModel As LKExamSessionGradeViewModel
         Get
-            If ExamSessionGradeLK Is Nothing Then
+            If ExamSessionGradeLK Is Nothing OrElse ExamSessionGrade_ExamSessionGradeLK Is Nothing Then
                 Return Nothing
             End If
             ' Returns Nothing until the lookup has loaded. If several rows carry the same grade,
@@ -148,12 +151,12 @@ Partial Public Class ExamSessionApplicantViewModel
     End Property
     Public Overrides ReadOnly Property ActivityDsc As String
         Get
-            ' Under an exam session parent the description is empty. Otherwise
-            ' LKExamSessionApplicantViewModel is read directly and must not be Nothing.
+            ' Under an exam session parent the description is empty. Otherwise it comes from
+            ' LKExamSessionApplicantViewModel, and is empty when that is Nothing.
             If Me.ParentCollection.ParentViewModelIsExamSession Then
                 Return ""
             End If
-            Return Me.LKExamSessionApplicantViewModel.ExamSessionDsc
+            Return If(Me.LKExamSessionApplicantViewModel?.ExamSessionDsc, "")
         End Get
     End Property
 
