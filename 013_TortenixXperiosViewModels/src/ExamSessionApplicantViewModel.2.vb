@@ -159,9 +159,10 @@ Partial Public Class ExamSessionApplicantViewModel
                 If doRaisePropertyChanged Then
                     RaisePropertyChanged("CertificateCost")
 
-                    ' CertificateCost_Formatted reads this value, so its binding must refresh
-                    ' with it.
+                    ' CertificateCost_Formatted and CertificateCost_Visible read this value, so
+                    ' their bindings must refresh with it.
                     RaisePropertyChanged("CertificateCost_Formatted")
+                    RaisePropertyChanged("CertificateCost_Visible")
                 End If
                 ItemModel.MarkAsModified()
                 If Attached Then
