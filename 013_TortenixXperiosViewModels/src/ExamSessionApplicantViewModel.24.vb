@@ -369,7 +369,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property Subject_Archive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Subject_SubjectLK?.Archive
+            Return If(Subject_SubjectLK?.Archive, False)
         End Get
     End Property
 
@@ -588,7 +588,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property Subsidy_SchoolID As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Subsidy_SubsidyLK?.SchoolID
+            Return If(Subsidy_SubsidyLK?.SchoolID, Guid.Empty)
         End Get
     End Property
 
@@ -752,7 +752,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property Subsidy_SubsidyValue As Single
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Subsidy_SubsidyLK?.SubsidyValue
+            Return If(Subsidy_SubsidyLK?.SubsidyValue, 0.0F)
         End Get
     End Property
 
