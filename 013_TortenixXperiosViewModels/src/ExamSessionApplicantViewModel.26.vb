@@ -60,6 +60,7 @@ Partial Public Class ExamSessionApplicantViewModel
             ' The cached lookup is reused only while its ID still equals ServiceType.
             ' Otherwise the list is scanned again and the first entry with that ID wins.
             If m_ServiceType_ServiceTypeLK Is Nothing OrElse m_ServiceType_ServiceTypeLK.ID <> ServiceType Then
+                m_ServiceType_ServiceTypeLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each LKServiceTypeViewModel As LKServiceTypeViewModel In ParentCollection.ServiceTypeLK
                         If LKServiceTypeViewModel.ID = ServiceType Then
