@@ -700,7 +700,7 @@ Partial Public Class ExamSessionApplicantViewModel
                 Case CInt(32)
                     ret = "Teacher"
                 Case CInt(32768)
-                    ret = "XperiosTeacher"
+                    ret = "XperiosCustomer"
                 Case CInt(4)
                     ret = "Crediror"
                 Case CInt(512)
@@ -788,7 +788,7 @@ Partial Public Class ExamSessionApplicantViewModel
 
 
     ''' <summary>
-    ''' Same user-setting-only rule. The "XperiosTeacher" text is produced for both 1024 and 32768.
+    ''' Same user-setting-only rule. The "XperiosTeacher" text is produced for 1024.
     ''' </summary>
     Public ReadOnly Property Booker_ContactCategory_XperiosTeacher_Visible As Boolean
         Get
