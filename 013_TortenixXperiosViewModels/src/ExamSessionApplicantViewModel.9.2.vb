@@ -123,9 +123,10 @@ Partial Public Class ExamSessionApplicantViewModel
                 ' cached right now. That can be Nothing or the contact of an earlier Booker
                 ' value. Every read made while the cache is empty or mismatched starts another
                 ' task, so each Booker_ field read in one binding pass can start its own.
+                Dim objStale = m_Booker_ContactLK
                 Task.Run(Async Function() As Task
                              'Load Foreign Key Cache
-                             Me.Booker_ContactLK = Nothing
+                             If m_Booker_ContactLK Is objStale Then Me.Booker_ContactLK = Nothing
                          End Function)
             End If
             Return m_Booker_ContactLK
