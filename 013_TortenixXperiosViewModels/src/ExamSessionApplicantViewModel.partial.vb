@@ -40,6 +40,7 @@ Partial Public Class ExamSessionApplicantViewModel
 			' changes, the lists are searched again.
 			If m_Remission_RemissionLK IsNot Nothing Then
 				If m_Remission_RemissionLK.ID = Remission Then Return m_Remission_RemissionLK
+				m_Remission_RemissionLK = Nothing
 			End If
 			If ParentCollection IsNot Nothing Then
 				' With duplicate IDs the first matching entry wins.
@@ -57,8 +58,8 @@ Partial Public Class ExamSessionApplicantViewModel
 					End If
 				Next
 			End If
-			' Returns the entry found by the search above, or the value already held when the
-			' search finds no match.
+			' Returns the entry found by the search above, or Nothing when the search finds no
+			' match.
 			Return m_Remission_RemissionLK
 		End Get
 		Set(value As LKRemissionViewModel)
