@@ -98,8 +98,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
     End Property
 
     ''' <summary>
-    ''' Rebuilds SlotTime from its own date plus the given hour and minute. This is the only
-    ''' place the time-only texts are notified.
+    ''' Rebuilds SlotTime from its own date plus the given hour and minute. The time-only texts
+    ''' are notified here as well as by the SlotTime setter.
     ''' </summary>
     Private Sub SetDateTime(Hour As Integer, Minutes As Integer)
 
@@ -114,8 +114,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
         ' Raised unconditionally, even when the SlotTime setter has already raised it because
         ' the value changed.
         RaisePropertyChanged(NameOf(Me.SlotTime))
-        ' This and the next text depend on the time part and are not raised by the SlotTime
-        ' setter, so they are raised here after the assignment.
+        ' This and the next text depend on the time part, so they are raised here after the
+        ' assignment.
         RaisePropertyChanged(NameOf(Me.SlotTime_TimeFormatted))
         RaisePropertyChanged(NameOf(Me.Time_Formatted))
 
@@ -547,10 +547,11 @@ Partial Public Class ExamSessionTimeSlotViewModel
             ' Ignored when no ItemModel is loaded.
             If Me.ItemModel IsNot Nothing Then
                 oldValue = Me.ItemModel.ExamSessionApplicant
-                ' The three notifications fire only when the key changes, including changes to
+                ' These notifications fire only when the key changes, including changes to
                 ' and from Nothing.
                 If Me.ChangePropertyValue(Me.ItemModel.ExamSessionApplicant, value, NameOf(Me.ExamSessionApplicant)) Then
                     RaisePropertyChanged(NameOf(Me.ExamSessionApplicant))
+                    RaisePropertyChanged(NameOf(Me.ExamSessionApplicant_IsChecked))
                     ' Details-view visibility depends on whether a key is set, so it is
                     ' refreshed together with the key.
                     RaisePropertyChanged(NameOf(Me.ExamSessionApplicant_Visible))
@@ -773,10 +774,13 @@ Partial Public Class ExamSessionTimeSlotViewModel
                 ' Notifies only on a real change.
                 If Me.ChangePropertyValue(Me.ItemModel.SlotTime, value, NameOf(Me.SlotTime)) Then
                     RaisePropertyChanged(NameOf(Me.SlotTime))
-                    ' Only these two are raised here. SlotTime_Hrs, SlotTime_Mins,
-                    ' SlotTime_TimeFormatted and Time_Formatted are raised from SetDateTime,
-                    ' so a direct SlotTime assignment does not notify them.
+                    ' The date text, the time texts and the hour and minute parts all derive
+                    ' from SlotTime, so they are raised together with it.
                     RaisePropertyChanged(NameOf(Me.SlotTime_Formatted))
+                    RaisePropertyChanged(NameOf(Me.SlotTime_TimeFormatted))
+                    RaisePropertyChanged(NameOf(Me.Time_Formatted))
+                    RaisePropertyChanged(NameOf(Me.SlotTime_Hrs))
+                    RaisePropertyChanged(NameOf(Me.SlotTime_Mins))
                 End If
                 ' Runs even when the value was unchanged.
                 Me.ItemModel.MarkAsModified()
@@ -1296,8 +1300,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
         Get
             ' Design-time placeholder converted from text to a Date.
             If Bootstrapper.IsDesignMode Then Return "01-Jan-2000"
-            ' The Date? from ?. converts Nothing to DateTime.MinValue.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.ApplicationDateTime
+            ' A Nothing Date? from ?. is replaced with DateTime.MinValue.
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.ApplicationDateTime, Date.MinValue)
         End Get
     End Property
 
