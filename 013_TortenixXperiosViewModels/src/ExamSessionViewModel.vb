@@ -306,7 +306,7 @@ Partial Public Class ExamSessionViewModel
                 If (ChangePropertyValue(ItemModel.AdditionalInformationForm, value, "AdditionalInformationForm")) Then
                     RaisePropertyChanged("AdditionalInformationForm")
                     RaisePropertyChanged("AdditionalInformationForm_Visible")
-                    RaisePropertyChanged("AdditionalInformationForm_AdditionalInformationFormLK")
+                    RaisePropertyChanged("AdditionalInformationForm_TortenixFormLK")
                 End If
                 PropertyModified("AdditionalInformationForm", oldValue, True)
             End If
