@@ -188,8 +188,8 @@ Public Class ExtractDataViewModel
                         ' RecordCountDsc being raised.
                         Task.Run(Async Function()
                                      Await ReadSQLServerDataAsync()
+                                     IsBusy = False
                                  End Function)
-                        IsBusy = False
 
                 End Select
             End If
@@ -707,8 +707,8 @@ Public Class ExtractDataViewModel
                 ' The table is published only after expansion, so the grid binds to the final set
                 ' of columns.
                 ExtractDataTable = ExtractedDataTable
-                RaisePropertyChanged("RecordCountDsc")
                 DataStage = DataStageEnum.Read
+                RaisePropertyChanged("RecordCountDsc")
             Else
                 DisplayErrorMessage("Read Data", CRC.ErrorContext)
                 ' A failed read leaves DataStage at NotRead, so the data tools stay hidden.
@@ -781,11 +781,11 @@ Public Class ExtractDataViewModel
                 If Row("ContactID") IsNot DBNull.Value Then
                     Dim CommInfo = New CommunicationInfoViewModel With {.ContactID = CType(Row("ContactID"), Guid?),
                                                                                     .Individual = CBool(Row("ContactIndividual")),
-                                                                                    .Title = Row("ContactTitle"),
+                                                                                    .Title = Convert.ToString(Row("ContactTitle")),
                                                                                     .FirstName = Row("ContactFirstName"),
                                                                                     .ContactName = Row("ContactLastName"),
-                                                                                    .Email = Row("ContactEmail"),
-                                                                                    .Mobile = Row("ContactMobile")}
+                                                                                    .Email = Convert.ToString(Row("ContactEmail")),
+                                                                                    .Mobile = Convert.ToString(Row("ContactMobile"))}
                     ' Only contacts with an email address are added, in SMS mode as well. Rows
                     ' without a ContactID are skipped.
                     If CommInfo.Email <> "" Then
