@@ -11,7 +11,7 @@ Public Class LKLearningMethodViewModelCollection
             ' filter matches by description prefix only, so archived entries stay in and the
             ' LookupTakeNo cap is not applied.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.LearningMethodDsc.ToLower.StartsWith(LKFilter.ToLower))
+                Return VMLK?.Where(Function(x) x.LearningMethodDsc.ToLower.StartsWith(LKFilter.ToLower))
             Else
                 Try
                     If VMLK Is Nothing Then
