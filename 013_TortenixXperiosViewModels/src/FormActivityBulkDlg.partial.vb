@@ -22,7 +22,7 @@ Partial Public MustInherit Class PupilActivityViewModel
             Await LoadLookupDLInvoiceAsync()
 
             ActivityFinanceViewModel.DLInvoiceLineViewModel = ParentCollection.ContactLedgerViewModelCollection.VmList.Where(Function(vm) vm.ID = InvoiceLineID.Value).FirstOrDefault
-            ActivityFinanceViewModel.DLInvoiceViewModel = ActivityFinanceViewModel.DLInvoiceLineViewModel.DLInvoiceViewModel
+            ActivityFinanceViewModel.DLInvoiceViewModel = ActivityFinanceViewModel.DLInvoiceLineViewModel?.DLInvoiceViewModel
         Else
             Dim CalculateValuesReply As ServerObjectReplyContext(Of CalculationOutput) = Await CalculateValuesAsync(AcademicYearTerm)
             If CalculateValuesReply.Success Then
