@@ -28,7 +28,7 @@ Public Class FormulaField
         End Get
         Set(value As Object)
             If ChangePropertyValue(m_DataValue, value) Then
-                RaisePropertyChanged("LocalFieldName")
+                RaisePropertyChanged(NameOf(DataValue))
             End If
         End Set
     End Property
