@@ -476,7 +476,7 @@ Public Class GenreViewModel
 
         ElseIf ItemModel.WasDeleted Then
             Dim LKGenreViewModel As LKGenreViewModel = Nothing
-            If LKGenreViewModelCollection IsNot Nothing Then
+            If LKGenreViewModelCollection IsNot Nothing AndAlso LKGenreViewModelCollection.VMLK IsNot Nothing Then
                 LKGenreViewModel = LKGenreViewModelCollection.VMLK.Where(Function(x) x.ID = Genre).FirstOrDefault
                 LKGenreViewModelCollection.VMLK.Remove(LKGenreViewModel)
 
