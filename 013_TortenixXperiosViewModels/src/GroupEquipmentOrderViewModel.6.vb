@@ -152,7 +152,7 @@ Partial Public Class GroupEquipmentOrderViewModel
 			If Bootstrapper.IsDesignMode Then
 				Return 1
 			End If
-			Return VATCode_VATCodeLK?.VATRate
+			Return If(VATCode_VATCodeLK?.VATRate, 0D)
 		End Get
 
 
