@@ -329,7 +329,7 @@ Partial Public Class GroupEquipmentOrderViewModel : Inherits ListModifyItemBaseV
                 Dim cur = ItemModel.GroupMemberID
                 If ChangePropertyValue(Of Guid)(ItemModel.GroupMemberID, value, "GroupMemberID") Then
                     RaisePropertyChanged("GroupMemberID")
-                    RaisePropertyChanged("GroupMemberID_GroupMemberIDLK")
+                    RaisePropertyChanged("GroupMemberID_GroupMemberLK")
                 End If
                 ItemModel.MarkAsModified()
                 If Attached = True Then ParentCollection.Modified = True
@@ -411,7 +411,8 @@ Partial Public Class GroupEquipmentOrderViewModel : Inherits ListModifyItemBaseV
                     ' Grid visibility of the invoice cell depends on HasValue, so a change
                     ' here must also refresh InvoiceTransID_Visible.
                     RaisePropertyChanged("InvoiceTransID_Visible")
-                    RaisePropertyChanged("InvoiceTransID_InvoiceTransIDLK")
+                    RaisePropertyChanged("InvoiceTransID_DLInvoiceLK")
+                    RaisePropertyChanged("InvoiceTransID_TransNo")
                 End If
                 ItemModel.MarkAsModified()
                 If Attached = True Then ParentCollection.Modified = True
