@@ -402,6 +402,7 @@ Partial Public Class GroupMemberTransferViewModel
                 'change this too (MUST match groupmember)
                 Me.TransferGroupMemberViewModel.GroupID = Me.LKGroupViewModelCollection.CurrentLKModel.ID
                 Me.TransferGroupMemberViewModel.Narrative = Me.LKGroupViewModelCollection.CurrentLKModel.DisplayName
+                Me.ToLKGroupViewModel = TryCast(Me.LKGroupViewModelCollection.CurrentLKModel, LKGroupViewModel)
                 Me.TransferGroupMemberViewModel.LedgerCode = Me.ToLKGroupViewModel.LedgerCode
                 ' These are raised by name on the new record so bound displays re-read after the
                 ' group change.
