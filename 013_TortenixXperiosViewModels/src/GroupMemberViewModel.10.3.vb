@@ -47,6 +47,7 @@ Partial Public Class GroupMemberViewModel
                 If Not (ID <> AcademicYear).GetValueOrDefault() Then
                     Return m_AcademicYear_AcademicYearLK
                 End If
+                m_AcademicYear_AcademicYearLK = Nothing
             End If
             If ParentCollection IsNot Nothing Then
                 For Each itm As LKAcademicYearViewModel In ParentCollection.AcademicYearLK
@@ -160,6 +161,7 @@ JustReturnLookupItem:
                 If Not (ID <> ActivityRate).GetValueOrDefault() Then
                     Return m_ActivityRate_ActivityRateLK
                 End If
+                m_ActivityRate_ActivityRateLK = Nothing
             End If
             If ParentCollection IsNot Nothing Then
                 For Each itm As LKActivityRateViewModel In ParentCollection.ActivityRateLK
