@@ -193,7 +193,7 @@ Partial Public Class GroupMemberViewModel
                 Case "M"
                     Return "Modification Requested"
                 Case "R"
-                    Return "RequestedCancellation"
+                    Return "Requested Cancellation"
                 Case "S"
                     Return "Transferred to Study"
                 Case Else
