@@ -45,7 +45,7 @@ Partial Public Class GroupMemberViewModel
             ' Design mode returns a fixed non-zero value so the designer needs no loaded
             ' applicant and the View-mode zero check keeps the field visible.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Me.InviteAuditionApplicant_AuditionApplicantLK?.PaidValue
+            Return If(Me.InviteAuditionApplicant_AuditionApplicantLK?.PaidValue, 0D)
         End Get
     End Property
 
@@ -152,7 +152,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Booker_Individual As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Me.Booker_BookerLK?.Individual
+            Return If(Me.Booker_BookerLK?.Individual, False)
         End Get
     End Property
 
@@ -191,7 +191,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Booker_ContactCategory As Integer
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Me.Booker_BookerLK?.ContactCategory
+            Return If(Me.Booker_BookerLK?.ContactCategory, 0)
         End Get
     End Property
 
@@ -747,7 +747,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Booker_BlockAllCommunication As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Me.Booker_BookerLK?.BlockAllCommunication
+            Return If(Me.Booker_BookerLK?.BlockAllCommunication, False)
         End Get
     End Property
 
