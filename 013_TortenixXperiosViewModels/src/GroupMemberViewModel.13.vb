@@ -599,7 +599,7 @@ Partial Public Class GroupMemberViewModel
            ' 1D instead of 0 lets the amount pass the non-zero test in _Visible and show a
            ' currency value in the designer.
            If Bootstrapper.IsDesignMode Then Return 1D
-           Return Debtor_DebtorLK?.DDAmount
+           Return If(Debtor_DebtorLK?.DDAmount, 0D)
        End Get
    End Property
 
@@ -833,7 +833,7 @@ Partial Public Class GroupMemberViewModel
            ' A non-zero placeholder keeps the submitted amount visible in the designer under the
            ' zero test in _Visible.
            If Bootstrapper.IsDesignMode Then Return 1D
-           Return Debtor_DebtorLK?.DDSubmittedAmount
+           Return If(Debtor_DebtorLK?.DDSubmittedAmount, 0D)
        End Get
    End Property
 
