@@ -441,7 +441,7 @@ Imports Tortenix.Xperios.Core
                     Return 1
                 End If
 
-                Return Term6InvoiceLineID_DLInvoiceLineLK?.PaidValue
+                Return If(Term6InvoiceLineID_DLInvoiceLineLK?.PaidValue, 0D)
             End Get
         End Property
         ''' <summary>
