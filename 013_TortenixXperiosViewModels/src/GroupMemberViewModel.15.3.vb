@@ -432,24 +432,30 @@ Partial Public Class GroupMemberViewModel
 
     ''' <summary>
     ''' Loads the invited applicant's lookup record for the current InviteAuditionApplicant. It
-    ''' returns at once when no ID is set or when the cached record already has that ID. Otherwise
+    ''' returns without fetching when no ID is set or when the cached record already has that ID. Otherwise
     ''' it refills the cached instance in place and creates one only when none exists. Anyone
     ''' already holding that instance therefore sees the new data once FetchDataFromID completes.
     ''' </summary>
     Public Async Function EnsureInviteAuditionApplicant_AuditionApplicantLKLoadedAsync() As Task
-        ' When InviteAuditionApplicant has no value, this comparison yields Nothing, which the If
-        ' treats as False. Control then reaches the HasValue check below, so an empty ID never
-        ' triggers a fetch.
-        If m_InviteAuditionApplicant_AuditionApplicantLK IsNot Nothing AndAlso
-               m_InviteAuditionApplicant_AuditionApplicantLK.ID = InviteAuditionApplicant Then Return
-        If Not InviteAuditionApplicant.HasValue Then Return
+        Await m_InviteAuditionApplicant_AuditionApplicantLKLock.WaitAsync()
+        Try
+            ' When InviteAuditionApplicant has no value, this comparison yields Nothing, which the If
+            ' treats as False. Control then reaches the HasValue check below, so an empty ID never
+            ' triggers a fetch.
+            If m_InviteAuditionApplicant_AuditionApplicantLK IsNot Nothing AndAlso
+                   m_InviteAuditionApplicant_AuditionApplicantLK.ID = InviteAuditionApplicant Then Return
+            If Not InviteAuditionApplicant.HasValue Then Return
 
-        ' When this runs from the getter's background task, the instance is created on that
-        ' thread. The getter's first read has already returned Nothing by then.
-        If m_InviteAuditionApplicant_AuditionApplicantLK Is Nothing Then m_InviteAuditionApplicant_AuditionApplicantLK = New LKAuditionApplicantViewModel()
-        Await m_InviteAuditionApplicant_AuditionApplicantLK.FetchDataFromID(InviteAuditionApplicant)
+            ' When this runs from the getter's background task, the instance is created on that
+            ' thread. The getter's first read has already returned Nothing by then.
+            If m_InviteAuditionApplicant_AuditionApplicantLK Is Nothing Then m_InviteAuditionApplicant_AuditionApplicantLK = New LKAuditionApplicantViewModel()
+            Await m_InviteAuditionApplicant_AuditionApplicantLK.FetchDataFromID(InviteAuditionApplicant)
+        Finally
+            m_InviteAuditionApplicant_AuditionApplicantLKLock.Release()
+        End Try
     End Function
 
+    Private ReadOnly m_InviteAuditionApplicant_AuditionApplicantLKLock As New System.Threading.SemaphoreSlim(1, 1)
     Private m_InviteAuditionApplicant_AuditionApplicantLK As LKAuditionApplicantViewModel = Nothing
     ''' <summary>
     ''' The cached lookup record for InviteAuditionApplicant. The getter keeps it in step with the
