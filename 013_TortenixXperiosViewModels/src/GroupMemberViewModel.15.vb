@@ -554,7 +554,7 @@ Partial Public Class GroupMemberViewModel
             ' A non-zero design value keeps the field visible in card view in the designer, since
             ' 0 would be hidden.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Me.DiscountCodeID_DiscountCodeLK?.DiscountCodeValue
+            Return (Me.DiscountCodeID_DiscountCodeLK?.DiscountCodeValue).GetValueOrDefault()
         End Get
     End Property
 
@@ -613,7 +613,7 @@ Partial Public Class GroupMemberViewModel
             ' A non-zero design value keeps the card view zero test from hiding the field in the
             ' designer.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Me.DiscountCodeID_DiscountCodeLK?.NoOfUses
+            Return (Me.DiscountCodeID_DiscountCodeLK?.NoOfUses).GetValueOrDefault()
         End Get
     End Property
 
@@ -658,7 +658,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' Same as NoOfUses: 1 passes the card view zero test.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Me.DiscountCodeID_DiscountCodeLK?.NoUsed
+            Return (Me.DiscountCodeID_DiscountCodeLK?.NoUsed).GetValueOrDefault()
         End Get
     End Property
 
