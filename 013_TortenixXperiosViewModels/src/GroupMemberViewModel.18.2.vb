@@ -466,6 +466,7 @@ Partial Public Class GroupMemberViewModel
                     ' Only an item whose ID equals the current key counts as loaded. A match is
                     ' returned at once and no load is started.
                     If (m_Booker_BookerLK.ID <> Booker.Value) Then
+                        m_Booker_BookerLK = Nothing
                     Else
                         Return m_Booker_BookerLK
                     End If
@@ -473,7 +474,7 @@ Partial Public Class GroupMemberViewModel
 
                 ' The load is started on another task and not awaited, so this read never blocks.
                 ' The getter falls through and returns whatever the field holds now. That is
-                ' Nothing on a first read, or the item for the previous key after Booker changed.
+                ' Nothing until the item for the current key has been loaded.
                 Task.Run(AddressOf EnsureBooker_BookerLKLoadedAsync)
             Else
                 ' With no key there is nothing to look up, so any held item is dropped and Nothing
