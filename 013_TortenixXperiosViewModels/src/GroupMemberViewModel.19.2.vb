@@ -550,9 +550,10 @@ Partial Public Class GroupMemberViewModel
             End If
 
             ' The cached row is reused only while its ID still equals Bursary1, so changing
-            ' Bursary1 forces a new search. The first row with a matching ID wins. If nothing
-            ' was cached and no row matches, Nothing is returned.
+            ' Bursary1 forces a new search. The first row with a matching ID wins. If no row
+            ' matches, Nothing is returned.
             If m_Bursary1_BursaryLK Is Nothing OrElse m_Bursary1_BursaryLK.ID <> Me.Bursary1 Then
+                m_Bursary1_BursaryLK = Nothing
                 ' Whenever a parent collection exists, only its list is searched and the local
                 ' BursaryLK is never consulted, even if that list holds the row.
                 If Me.ParentCollection IsNot Nothing Then
