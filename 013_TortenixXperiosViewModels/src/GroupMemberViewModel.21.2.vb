@@ -109,7 +109,7 @@ Partial Public Class GroupMemberViewModel
             ' In design mode the amount is a nonzero 1, so the field stays visible under the
             ' ViewMode rule in the designer.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Debtor_DebtorLK?.DDSubmittedAmount
+            Return If(Debtor_DebtorLK?.DDSubmittedAmount, 0D)
         End Get
     End Property
 
