@@ -129,7 +129,7 @@ Partial Public Class GroupMemberViewModel
             End If
             ' At design time this amount reads 1, so master-view visibility treats it as nonzero
             ' and shows it.
-            Return Term3InvoiceLineID_DLInvoiceLineLK?.Bursary1Amt
+            Return If(Term3InvoiceLineID_DLInvoiceLineLK?.Bursary1Amt, 0D)
         End Get
     End Property
     ''' <summary>
@@ -200,7 +200,7 @@ Partial Public Class GroupMemberViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return 1
             End If
-            Return Term3InvoiceLineID_DLInvoiceLineLK?.Bursary2Amt
+            Return If(Term3InvoiceLineID_DLInvoiceLineLK?.Bursary2Amt, 0D)
         End Get
     End Property
     ''' <summary>
@@ -311,7 +311,7 @@ Partial Public Class GroupMemberViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return 1
             End If
-            Return Term3InvoiceLineID_DLInvoiceLineLK?.RemissionAmt
+            Return If(Term3InvoiceLineID_DLInvoiceLineLK?.RemissionAmt, 0D)
         End Get
     End Property
     ''' <summary>
@@ -422,7 +422,7 @@ Partial Public Class GroupMemberViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return 1
             End If
-            Return Term3InvoiceLineID_DLInvoiceLineLK?.DiscountCodeAmt
+            Return If(Term3InvoiceLineID_DLInvoiceLineLK?.DiscountCodeAmt, 0D)
         End Get
     End Property
     ''' <summary>
@@ -659,7 +659,7 @@ Partial Public Class GroupMemberViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return 1
             End If
-            Return Term3InvoiceLineID_DLInvoiceLineLK?.SiblingDiscountValue
+            Return If(Term3InvoiceLineID_DLInvoiceLineLK?.SiblingDiscountValue, 0F)
         End Get
     End Property
     ''' <summary>
@@ -728,7 +728,7 @@ Partial Public Class GroupMemberViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return 1
             End If
-            Return Term3InvoiceLineID_DLInvoiceLineLK?.SiblingDiscount
+            Return If(Term3InvoiceLineID_DLInvoiceLineLK?.SiblingDiscount, 0D)
         End Get
     End Property
     ''' <summary>
@@ -843,7 +843,7 @@ Partial Public Class GroupMemberViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return 1
             End If
-            Return Term3InvoiceLineID_DLInvoiceLineLK?.MultiDiscountValue
+            Return If(Term3InvoiceLineID_DLInvoiceLineLK?.MultiDiscountValue, 0F)
         End Get
     End Property
     ''' <summary>
