@@ -613,19 +613,18 @@ Partial Public Class GroupMemberViewModel
     <VSEditor("tblGroupMember", "GroupID")>
     Public Property GroupID As Guid
         Get
-            ' ItemModel.GroupID is nullable and .Value throws InvalidOperationException when it is
-            ' empty, so this getter requires a GroupID on any attached model. With no model and no
-            ' lookup, Nothing becomes Guid.Empty because the result type is the non-nullable Guid.
-            Return If(Bootstrapper.IsDesignMode, Guid.Parse("00000000-0000-0000-0000-000000000000"), If(ItemModel IsNot Nothing, ItemModel.GroupID.Value, If(LKGroupMemberViewModel IsNot Nothing, (CType(LKGroupMemberViewModel, BaseViewModel)).GetValue(Of Guid)("GroupID"), Nothing)))
+            ' ItemModel.GroupID is nullable, so an empty GroupID on an attached model reads as
+            ' Guid.Empty. With no model and no lookup, Nothing becomes Guid.Empty because the
+            ' result type is the non-nullable Guid.
+            Return If(Bootstrapper.IsDesignMode, Guid.Parse("00000000-0000-0000-0000-000000000000"), If(ItemModel IsNot Nothing, ItemModel.GroupID.GetValueOrDefault(), If(LKGroupMemberViewModel IsNot Nothing, (CType(LKGroupMemberViewModel, BaseViewModel)).GetValue(Of Guid)("GroupID"), Nothing)))
         End Get
         Set(ByVal value As Guid)
             If ItemModel Is Nothing Then
                 Exit Property
             End If
 
-            ' This also reads .Value, so the setter throws before any change when the stored
-            ' GroupID is empty.
-            Dim oldValue As Guid = ItemModel.GroupID.Value
+            ' An empty stored GroupID is recorded as Guid.Empty for the old value.
+            Dim oldValue As Guid = ItemModel.GroupID.GetValueOrDefault()
             ' The type argument widens the Guid value to Guid? to match the nullable model field.
             If ChangePropertyValue(Of Guid?)(ItemModel.GroupID, value, "GroupID") Then
                 RaisePropertyChanged("GroupID")
