@@ -77,7 +77,7 @@ Partial Public Class GroupMemberViewModel
 	Public ReadOnly Property PupilID_Contact1ShareInfoAllowed() As Boolean
 		Get
 			If Bootstrapper.IsDesignMode Then Return False
-			Return PupilID_PupilLK?.Contact1ShareInfoAllowed
+			Return If(PupilID_PupilLK?.Contact1ShareInfoAllowed, False)
 		End Get
 	End Property
 
@@ -113,7 +113,7 @@ Partial Public Class GroupMemberViewModel
 	Public ReadOnly Property PupilID_Contact2ShareInfoAllowed() As Boolean
 		Get
 			If Bootstrapper.IsDesignMode Then Return False
-			Return PupilID_PupilLK?.Contact2ShareInfoAllowed
+			Return If(PupilID_PupilLK?.Contact2ShareInfoAllowed, False)
 		End Get
 	End Property
 
