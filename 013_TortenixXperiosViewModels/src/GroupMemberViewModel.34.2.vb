@@ -402,7 +402,8 @@ Partial Public Class GroupMemberViewModel
             If m_GroupID_GroupLK Is Nothing OrElse
                m_GroupID_GroupLK.ID <> Me.GroupID Then
                 ' The scan stops at the first item whose ID equals GroupID. If no item matches,
-                ' the field keeps whatever it held before the scan.
+                ' the field is left as Nothing.
+                m_GroupID_GroupLK = Nothing
                 If Me.ParentCollection IsNot Nothing Then
                     For Each oItem In Me.ParentCollection.GroupLK
                         If oItem.ID = Me.GroupID Then
