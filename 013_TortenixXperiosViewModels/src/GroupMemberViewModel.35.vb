@@ -527,7 +527,7 @@ Partial Public Class GroupMemberViewModel
             Else
                 ' This reads the stored offset for the loaded pupil. The design-mode branch
                 ' above supplies 1 instead.
-                Return PupilID_PupilLK?.SchoolYearOffset
+                Return If(PupilID_PupilLK?.SchoolYearOffset, 0)
             End If
         End Get
     End Property
@@ -804,7 +804,7 @@ Partial Public Class GroupMemberViewModel
             Else
                 ' This reads the stored flag for the loaded pupil. The design-mode branch
                 ' above supplies False instead.
-                Return PupilID_PupilLK?.YoungCarer
+                Return If(PupilID_PupilLK?.YoungCarer, False)
             End If
         End Get
     End Property
