@@ -321,7 +321,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' Design-mode placeholder value.
             If Bootstrapper.IsDesignMode = True Then Return 1
-            Return Remission_RemissionLK?.RemissionValue
+            Return (Remission_RemissionLK?.RemissionValue).GetValueOrDefault()
         End Get
     End Property
     Public ReadOnly Property Remission_RemissionValue_Formatted As String
@@ -371,7 +371,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' In design mode the Boolean fields return False.
             If Bootstrapper.IsDesignMode = True Then Return False
-            Return Remission_RemissionLK?.AvailableOnline
+            Return (Remission_RemissionLK?.AvailableOnline).GetValueOrDefault()
         End Get
     End Property
     Public ReadOnly Property Remission_AvailableOnline_Label As String
@@ -506,7 +506,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' Design-mode placeholder value.
             If Bootstrapper.IsDesignMode = True Then Return 1
-            Return Remission_RemissionLK?.ServiceTypeCategoryGroup
+            Return (Remission_RemissionLK?.ServiceTypeCategoryGroup).GetValueOrDefault()
         End Get
     End Property
     Public ReadOnly Property Remission_ServiceTypeCategoryGroup_Formatted As String
