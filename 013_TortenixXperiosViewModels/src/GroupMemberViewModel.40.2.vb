@@ -34,6 +34,7 @@ Partial Public Class GroupMemberViewModel
             ' longer equals InterestSource. Repeated reads with the same ID skip the linear
             ' scan.
             If m_InterestSource_InterestSourceLK Is Nothing OrElse m_InterestSource_InterestSourceLK.ID <> InterestSource Then
+                m_InterestSource_InterestSourceLK = Nothing
                 ' A member inside a collection resolves against the collection's shared list.
                 ' A standalone member resolves against its own list. The checks above
                 ' guarantee that whichever list is used here is not Nothing.
