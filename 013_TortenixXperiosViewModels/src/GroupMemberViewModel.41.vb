@@ -41,10 +41,12 @@ Public Partial Class GroupMemberViewModel
 
     Public Overrides Async Function LoadNestedCollectionsAsync() As Task(Of ServerReplyContext)
         Dim ret As New ServerReplyContext
-        ' Evidence loads only when the collection is Nothing, which the constructor never leaves
-        ' it.
-        If Me.GroupEvidenceViewModelCollection Is Nothing Then
-            Me.GroupEvidenceViewModelCollection = New GroupEvidenceViewModelCollection(Me.RootViewModel, Me)
+        ' Evidence loads while the collection is Nothing or still empty, as the constructor
+        ' leaves it.
+        If Me.GroupEvidenceViewModelCollection Is Nothing OrElse Me.GroupEvidenceViewModelCollection.VmList.Count = 0 Then
+            If Me.GroupEvidenceViewModelCollection Is Nothing Then
+                Me.GroupEvidenceViewModelCollection = New GroupEvidenceViewModelCollection(Me.RootViewModel, Me)
+            End If
             ret = Await Me.GroupEvidenceViewModelCollection.GetItemsByGroupMemberIDAsync(Me.GroupMemberID)
             If ret.Success Then
                 Me.RaisePropertyChanged(NameOf(Me.GroupEvidenceViewModelCollection))
