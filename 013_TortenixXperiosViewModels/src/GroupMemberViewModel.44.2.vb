@@ -60,6 +60,7 @@ Partial Public Class GroupMemberViewModel
             ' The cached entry is reused only while its ID still equals Remission, so changing
             ' Remission forces a fresh search on the next read.
             If Not m_Remission_RemissionLK Is Nothing AndAlso m_Remission_RemissionLK.ID = Remission Then GoTo ReadMVM
+            m_Remission_RemissionLK = Nothing
             If Not ParentCollection Is Nothing Then
                 ' The first entry whose ID matches is kept and later duplicates are ignored.
                 For Each MVM In ParentCollection.RemissionLK
