@@ -94,6 +94,7 @@ Partial Public Class GroupMemberViewModel
                 ' Subject is known to be set here, so the ID comparison gives a real result. When
                 ' the cached item already matches, neither list is searched.
                 If m_Subject_SubjectLK Is Nothing OrElse m_Subject_SubjectLK.ID <> Subject Then
+                    m_Subject_SubjectLK = Nothing
                     If ParentCollection Is Nothing = False Then
                         ' Inside a collection, the collection's shared SubjectLK list is searched.
                         ' The row's own SubjectLK is used only when it has no collection. The
@@ -203,6 +204,7 @@ Partial Public Class GroupMemberViewModel
                 Return Nothing
             Else
                 If m_Subsidy_SubsidyLK Is Nothing OrElse m_Subsidy_SubsidyLK.ID <> Subsidy Then
+                    m_Subsidy_SubsidyLK = Nothing
                     If ParentCollection Is Nothing = False Then
                         For Each item In ParentCollection.SubsidyLK
                             If item.ID = Subsidy Then
