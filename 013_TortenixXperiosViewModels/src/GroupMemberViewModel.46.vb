@@ -266,6 +266,7 @@ Partial Public Class GroupMemberViewModel
             ' at the first entry with a matching ID, so with duplicate IDs the earliest one
             ' wins.
             If m_VATCode_VATCodeLK Is Nothing OrElse m_VATCode_VATCodeLK.ID <> Me.VATCode Then
+                m_VATCode_VATCodeLK = Nothing
                 ' attempt to retrieve cached FK
                 If Me.ParentCollection IsNot Nothing Then
                     For Each lkmodel In Me.ParentCollection.VATCodeLK
