@@ -468,7 +468,7 @@ Partial Public Class GroupMemberViewModel
                     Me.RaisePropertyChanged(NameOf(AdditionalInformationForm))
 
                     Me.RaisePropertyChanged("AdditionalInformationForm_Visible")
-                    Me.RaisePropertyChanged("AdditionalInformationForm_AdditionalInformationFormLK")
+                    Me.RaisePropertyChanged("AdditionalInformationForm_TortenixFormLK")
                 End If
                 Me.ItemModel.MarkAsModified()
                 If Me.Attached Then Me.ParentCollection.Modified = True
