@@ -250,7 +250,7 @@ Partial Public Class GroupMemberViewModel
 #Region "Lookups"
 
     Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-        Await MyBase.LoadLookupsAsync()
+        Return Await MyBase.LoadLookupsAsync()
     End Function
 
 #End Region
