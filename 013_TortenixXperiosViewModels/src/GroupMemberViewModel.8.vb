@@ -34,7 +34,7 @@ Public ReadOnly Property AuditionApplicant_Status_Formatted() As String
                 Case "M"
                     RetVal = "Modification Requested"
                 Case "R"
-                    RetVal = "RequestedCancellation"
+                    RetVal = "Requested Cancellation"
                 Case "S"
                     RetVal = "Transferred to Study"
                 Case Else
