@@ -148,7 +148,7 @@ Partial Public Class DiaryViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
-            Return Assessment_AssessmentLK?.AssessmentValue
+            Return If(Assessment_AssessmentLK?.AssessmentValue, 0)
         End Get
     End Property
     Public ReadOnly Property Assessment_AssessmentValue_Label As String
@@ -192,7 +192,7 @@ Partial Public Class DiaryViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
-            Return Assessment_AssessmentLK?.NQEQUIV
+            Return If(Assessment_AssessmentLK?.NQEQUIV, 0)
         End Get
     End Property
     Public ReadOnly Property Assessment_NQEQUIV_Label As String
