@@ -650,6 +650,7 @@ Partial Public Class EventDelegateViewModel
         ItemModel?.ClearModified()
         ModifiedItemModel = Nothing
         ItemModel?.MarkAsUnmodified()
+        If Not Context.Success Then Return Context
         Return New ServerReplyContext(True, "", Me)
     End Function
 #End Region
