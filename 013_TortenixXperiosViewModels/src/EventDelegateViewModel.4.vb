@@ -72,7 +72,7 @@ Partial Public Class EventDelegateViewModel
         Get
             ' A Boolean has no placeholder text, so design mode just returns False.
             If Bootstrapper.IsDesignMode Then Return False
-            Return Me.Booker_ContactLK?.Individual
+            Return If(Me.Booker_ContactLK?.Individual, False)
         End Get
     End Property
     Public ReadOnly Property Booker_Individual_Label As String
@@ -661,7 +661,7 @@ Partial Public Class EventDelegateViewModel
             ' The placeholder string is converted to a Date implicitly on return. It is only
             ' used in design mode.
             If Bootstrapper.IsDesignMode Then Return "01-Jan-2000"
-            Return Me.Booker_ContactLK?.CreatedDate
+            Return If(Me.Booker_ContactLK?.CreatedDate, New Date)
         End Get
     End Property
     ''' <summary>
@@ -673,9 +673,11 @@ Partial Public Class EventDelegateViewModel
             Dim Result = ""
             ' For example, 5 March 2024 renders as "05-Mar-24" under an English UI culture.
             ' The month abbreviation follows CurrentUICulture, not CurrentCulture. The
-            ' two-digit year makes 1999 and 2099 both end in "-99". The default Date formats
-            ' as "01-Jan-01".
-            If (Not Me.UserGetFormattedValue("Booker_CreatedDate", Result)) Then Result = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Me.Booker_CreatedDate)
+            ' two-digit year makes 1999 and 2099 both end in "-99". With no booker contact the
+            ' value stays empty.
+            If Bootstrapper.IsDesignMode OrElse Me.Booker_ContactLK IsNot Nothing Then
+                If (Not Me.UserGetFormattedValue("Booker_CreatedDate", Result)) Then Result = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Me.Booker_CreatedDate)
+            End If
             Return Result
         End Get
     End Property
