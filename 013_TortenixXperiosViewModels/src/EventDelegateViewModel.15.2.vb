@@ -26,7 +26,7 @@ Partial Public Class EventDelegateViewModel
             ' In design mode a fixed sample is returned instead of reading the linked discount
             ' code.
             If (Bootstrapper.IsDesignMode) Then Return False
-            Return Me.DiscountCodeID_DiscountCodeLK?.Archive
+            Return If(Me.DiscountCodeID_DiscountCodeLK?.Archive, False)
         End Get
     End Property
     Public ReadOnly Property DiscountCodeID_Archive_Label As String
