@@ -586,9 +586,9 @@ Partial Public Class EventDelegateViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                ' With no pupil loaded, ?. yields Nothing, which is then returned through this
-                ' Boolean property.
-                Return Me.PupilID_PupilLK?.Contact1ShareInfoAllowed
+                ' With no pupil loaded, ?. yields Nothing, which this Boolean property returns as
+                ' False.
+                Return If(Me.PupilID_PupilLK?.Contact1ShareInfoAllowed, False)
             End If
         End Get
     End Property
@@ -631,7 +631,7 @@ Partial Public Class EventDelegateViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.PupilID_PupilLK?.Contact2ShareInfoAllowed
+                Return If(Me.PupilID_PupilLK?.Contact2ShareInfoAllowed, False)
             End If
         End Get
     End Property
