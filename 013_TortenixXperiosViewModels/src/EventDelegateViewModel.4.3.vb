@@ -667,7 +667,7 @@ Partial Public Class EventDelegateViewModel
     End Get
     Set(ByVal value As Guid)
       If Not (ItemModel Is Nothing) Then
-        Dim OldValue As Guid = ItemModel.EventID
+        Dim OldValue As Guid = ItemModel.EventID.GetValueOrDefault()
         ' EventID_EventIDLK is refreshed together with the ID so any bound lookup follows the new
         ' event.
         If ChangePropertyValue(ItemModel.EventID, value, "EventID") Then
