@@ -3528,9 +3528,9 @@ Partial Public Class EventEvidenceViewModel
                         Process.Start(ExtProcessStartInfo)
                     End If
                 Else
-                    ' The file path is started without awaiting, so the command returns before the
-                    ' secure address is fetched or the file is opened.
-                    Task.Run(Async Function()
+                    ' The file path is awaited, so a failure while fetching the secure address or
+                    ' opening the file reaches the caller of this command.
+                    Await Task.Run(Async Function()
                                  Await OpenAttachmentAsync()
                              End Function)
                 End If
