@@ -695,7 +695,7 @@ Partial Public Class EventViewModel
             ' The design-mode category is the Tuition member, so the formatted property can
             ' resolve a caption in the designer.
             If Bootstrapper.IsDesignMode Then Return ServiceTypeModel.ServiceTypeCategoryEnum.Tuition
-            Return ServiceType_ServiceTypeLK?.ServiceTypeCategory
+            Return If(ServiceType_ServiceTypeLK?.ServiceTypeCategory, CByte(0))
         End Get
     End Property
     ''' <summary>
@@ -815,7 +815,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_LedgerCode As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return ServiceType_ServiceTypeLK?.LedgerCode
+            Return If(ServiceType_ServiceTypeLK?.LedgerCode, Guid.Empty)
         End Get
     End Property
     ''' <summary>

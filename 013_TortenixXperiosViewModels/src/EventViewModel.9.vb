@@ -181,7 +181,7 @@ Partial Public Class EventViewModel
         Get
             ' Design mode shows the flag unticked.
             If Bootstrapper.IsDesignMode Then Return False
-            Return ServiceType_ServiceTypeLK?.OfferDiscountCodes
+            Return If(ServiceType_ServiceTypeLK?.OfferDiscountCodes, False)
         End Get
     End Property
     Public ReadOnly Property ServiceType_OfferDiscountCodes_Label As String
@@ -221,7 +221,7 @@ Partial Public Class EventViewModel
         Get
             ' Design mode uses 1 as a sample number of days.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return ServiceType_ServiceTypeLK?.DaysOffersOpen
+            Return If(ServiceType_ServiceTypeLK?.DaysOffersOpen, CByte(0))
         End Get
     End Property
     Public ReadOnly Property ServiceType_DaysOffersOpen_Label As String
@@ -303,7 +303,7 @@ Partial Public Class EventViewModel
         Get
             ' Design mode uses 1 as a sample frequency.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return ServiceType_ServiceTypeLK?.OfferNotificationFrequency
+            Return If(ServiceType_ServiceTypeLK?.OfferNotificationFrequency, CByte(0))
         End Get
     End Property
     Public ReadOnly Property ServiceType_OfferNotificationFrequency_Label As String
@@ -343,7 +343,7 @@ Partial Public Class EventViewModel
         Get
             ' Design mode uses 1 as a sample number of days.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return ServiceType_ServiceTypeLK?.DaysInvitesOpen
+            Return If(ServiceType_ServiceTypeLK?.DaysInvitesOpen, CByte(0))
         End Get
     End Property
     Public ReadOnly Property ServiceType_DaysInvitesOpen_Label As String
@@ -424,7 +424,7 @@ Partial Public Class EventViewModel
         Get
             ' Design mode uses 1 as a sample frequency.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return ServiceType_ServiceTypeLK?.InviteNotificationFrequency
+            Return If(ServiceType_ServiceTypeLK?.InviteNotificationFrequency, CByte(0))
         End Get
     End Property
     Public ReadOnly Property ServiceType_InviteNotificationFrequency_Label As String
@@ -553,7 +553,7 @@ Partial Public Class EventViewModel
         Get
             ' Design mode uses code 0, which formats as "Individual".
             If Bootstrapper.IsDesignMode Then Return 0
-            Return ServiceType_ServiceTypeLK?.BookingType
+            Return If(ServiceType_ServiceTypeLK?.BookingType, 0)
         End Get
     End Property
     Public ReadOnly Property ServiceType_BookingType_Formatted As String
@@ -835,7 +835,7 @@ Partial Public Class EventViewModel
         Get
             ' Design mode shows the flag unticked.
             If Bootstrapper.IsDesignMode Then Return False
-            Return ServiceType_ServiceTypeLK?.ShowInCatalog
+            Return If(ServiceType_ServiceTypeLK?.ShowInCatalog, False)
         End Get
     End Property
     Public ReadOnly Property ServiceType_ShowInCatalog_Label As String
