@@ -911,8 +911,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
 
     ''' <summary>
     ''' Applicant fields from here on are read-only copies from the applicant lookup. The ?.
-    ''' gives Nothing when no lookup is present, and that converts to the Guid default for this
-    ''' non-nullable return.
+    ''' gives Nothing when no lookup is present, and that is replaced with the Guid default for
+    ''' this non-nullable return.
     ''' </summary>
     <VSEditor("tblExamSessionApplicant", "ExamSession")>
     Public ReadOnly Property ExamSessionApplicant_ExamSession As Guid
@@ -920,7 +920,7 @@ Partial Public Class ExamSessionTimeSlotViewModel
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ' There is no ItemModel fallback for these fields. The applicant lookup is their
             ' only source.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.ExamSession
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.ExamSession, Guid.Empty)
         End Get
     End Property
 
@@ -1548,8 +1548,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
     Public ReadOnly Property ExamSessionApplicant_Bursary1Amt As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            ' Nothing from ?. converts to 0.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.Bursary1Amt
+            ' A Nothing from ?. is replaced with 0.
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.Bursary1Amt, 0D)
         End Get
     End Property
 
@@ -1606,8 +1606,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
     Public ReadOnly Property ExamSessionApplicant_Bursary2Amt As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            ' Nothing from ?. converts to 0.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.Bursary2Amt
+            ' A Nothing from ?. is replaced with 0.
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.Bursary2Amt, 0D)
         End Get
     End Property
 
@@ -2333,8 +2333,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
     Public ReadOnly Property ExamSessionApplicant_TeacherGivenPermission As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            ' Nothing from ?. converts to False.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.TeacherGivenPermission
+            ' A Nothing from ?. is replaced with False.
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.TeacherGivenPermission, False)
         End Get
     End Property
 
@@ -2464,8 +2464,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
     Public ReadOnly Property ExamSessionApplicant_PrerequisiteResult As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            ' Nothing from ?. converts to False.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.PrerequisiteResult
+            ' A Nothing from ?. is replaced with False.
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.PrerequisiteResult, False)
         End Get
     End Property
 
@@ -2642,13 +2642,13 @@ Partial Public Class ExamSessionTimeSlotViewModel
 #Region "ExamSessionApplicant_ExamSessionGrade"
 
     ''' <summary>
-    ''' Non-nullable Guid. A missing lookup converts to the Guid default.
+    ''' Non-nullable Guid. A missing lookup gives the Guid default.
     ''' </summary>
     <VSEditor("tblExamSessionApplicant", "ExamSessionGrade")>
     Public ReadOnly Property ExamSessionApplicant_ExamSessionGrade As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.ExamSessionGrade
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.ExamSessionGrade, Guid.Empty)
         End Get
     End Property
 
@@ -2686,8 +2686,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
     Public ReadOnly Property ExamSessionApplicant_AccompanistRequired As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            ' Nothing from ?. converts to False.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.AccompanistRequired
+            ' A Nothing from ?. is replaced with False.
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.AccompanistRequired, False)
         End Get
     End Property
 
@@ -2725,8 +2725,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
     Public ReadOnly Property ExamSessionApplicant_AccompanistCost As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            ' Nothing from ?. converts to 0.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.AccompanistCost
+            ' A Nothing from ?. is replaced with 0.
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.AccompanistCost, 0D)
         End Get
     End Property
 
@@ -2780,8 +2780,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
     Public ReadOnly Property ExamSessionApplicant_CertificateRequired As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            ' Nothing from ?. converts to False.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.CertificateRequired
+            ' A Nothing from ?. is replaced with False.
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.CertificateRequired, False)
         End Get
     End Property
 
@@ -2819,8 +2819,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
     Public ReadOnly Property ExamSessionApplicant_CertificateCost As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            ' Nothing from ?. converts to 0.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.CertificateCost
+            ' A Nothing from ?. is replaced with 0.
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.CertificateCost, 0D)
         End Get
     End Property
 
@@ -3063,8 +3063,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
     Public ReadOnly Property ExamSessionApplicant_Discount As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            ' Nothing from ?. converts to 0.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.Discount
+            ' A Nothing from ?. is replaced with 0.
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.Discount, 0D)
         End Get
     End Property
 
@@ -3164,8 +3164,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
     Public ReadOnly Property ExamSessionApplicant_VATCode As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ' Non-nullable Guid. A missing lookup converts to the Guid default.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.VATCode
+            ' Non-nullable Guid. A missing lookup gives the Guid default.
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.VATCode, Guid.Empty)
         End Get
     End Property
 
@@ -3252,8 +3252,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
     Public ReadOnly Property ExamSessionApplicant_ServiceType As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ' Non-nullable Guid. A missing lookup converts to the Guid default.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.ServiceType
+            ' Non-nullable Guid. A missing lookup gives the Guid default.
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.ServiceType, Guid.Empty)
         End Get
     End Property
 
@@ -3339,7 +3339,7 @@ Partial Public Class ExamSessionTimeSlotViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return 1
             ' A Byte, so 0 to 255. A missing lookup gives 0.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.ServiceTypeCategory
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.ServiceTypeCategory, CByte(0))
         End Get
     End Property
 
@@ -3377,8 +3377,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
     Public ReadOnly Property ExamSessionApplicant_AcademicYear As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ' Non-nullable Guid. A missing lookup converts to the Guid default.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.AcademicYear
+            ' Non-nullable Guid. A missing lookup gives the Guid default.
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.AcademicYear, Guid.Empty)
         End Get
     End Property
 
@@ -3512,8 +3512,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
     Public ReadOnly Property ExamSessionApplicant_BlockAllCommunication As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            ' Nothing from ?. converts to False.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.BlockAllCommunication
+            ' A Nothing from ?. is replaced with False.
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.BlockAllCommunication, False)
         End Get
     End Property
 
@@ -3554,8 +3554,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
     Public ReadOnly Property ExamSessionApplicant_TransValue As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            ' Nothing from ?. converts to 0.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.TransValue
+            ' A Nothing from ?. is replaced with 0.
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.TransValue, 0D)
         End Get
     End Property
 
@@ -3612,8 +3612,8 @@ Partial Public Class ExamSessionTimeSlotViewModel
     Public ReadOnly Property ExamSessionApplicant_PaidValue As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            ' Nothing from ?. converts to 0.
-            Return Me.ExamSessionApplicant_ExamSessionApplicantLK?.PaidValue
+            ' A Nothing from ?. is replaced with 0.
+            Return If(Me.ExamSessionApplicant_ExamSessionApplicantLK?.PaidValue, 0D)
         End Get
     End Property
 
