@@ -222,7 +222,8 @@ Public Class FacultyViewModel
             If value = False Then
                 Me.Manager = Nothing
             Else
-                Me.Manager = Nothing
+                ' Ticking keeps the chosen manager; only an empty box stays empty.
+                If Not Me.Manager.HasValue Then Me.Manager = Nothing
             End If
             RaisePropertyChanged(NameOf(Manager_IsChecked))
             RaisePropertyChanged(NameOf(Manager_Visible))
