@@ -41,7 +41,7 @@ Partial Public Class GroupMemberViewModel
                         Case "M"
                             Result = "Modification Requested"
                         Case "R"
-                            Result = "RequestedCancellation"
+                            Result = "Requested Cancellation"
                         Case "S"
                             Result = "Transferred to Study"
                         Case Else
