@@ -393,7 +393,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property InviteAuditionApplicant_PaidValue As Decimal
         Get
             ' The design value 1 makes the formatted text non-empty in the designer.
-            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, 1, InviteAuditionApplicant_AuditionApplicantLK?.PaidValue)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, 1, If(InviteAuditionApplicant_AuditionApplicantLK?.PaidValue, 0D))
         End Get
     End Property
 
@@ -573,7 +573,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Booker_Individual As Boolean
         Get
             ' In design mode this reads False without touching the lookup.
-            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, False, Booker_BookerLK?.Individual)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, False, If(Booker_BookerLK?.Individual, False))
         End Get
     End Property
 
@@ -613,7 +613,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' The design value 1 is non-zero, so the field stays visible under NotEmpty in the
             ' designer.
-            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, 1, Booker_BookerLK?.ContactCategory)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, 1, If(Booker_BookerLK?.ContactCategory, 0))
         End Get
     End Property
 

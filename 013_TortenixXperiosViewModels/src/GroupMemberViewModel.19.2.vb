@@ -431,7 +431,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Booker_BlockAllCommunication As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then Return False
-            Return Booker_BookerLK?.BlockAllCommunication
+            Return If(Booker_BookerLK?.BlockAllCommunication, False)
         End Get
     End Property
 
