@@ -47,7 +47,7 @@ Partial Public Class GroupMemberViewModel
                 Return 1D
             Else
                 ' Each get reads the lookup again; nothing is cached here.
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.Bursary1Amt
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.Bursary1Amt, 0D)
             End If
         End Get
     End Property
@@ -107,7 +107,7 @@ Partial Public Class GroupMemberViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1D
             Else
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.Bursary2Amt
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.Bursary2Amt, 0D)
             End If
         End Get
     End Property
@@ -202,7 +202,7 @@ Partial Public Class GroupMemberViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1D
             Else
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.RemissionAmt
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.RemissionAmt, 0D)
             End If
         End Get
     End Property
@@ -295,7 +295,7 @@ Partial Public Class GroupMemberViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1D
             Else
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.DiscountCodeAmt
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.DiscountCodeAmt, 0D)
             End If
         End Get
     End Property
@@ -392,7 +392,7 @@ Partial Public Class GroupMemberViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1D
             Else
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.SiblingDiscount
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.SiblingDiscount, 0D)
             End If
         End Get
     End Property

@@ -185,7 +185,7 @@ Partial Public Class GroupMemberViewModel
                 ' A nonzero sample keeps the control visible and formatted at design time.
                 Return CType(1.0F, Single)
             End If
-            Return Term3InvoiceLineID_DLInvoiceLineLK?.SiblingDiscountValue
+            Return If(Term3InvoiceLineID_DLInvoiceLineLK?.SiblingDiscountValue, 0F)
         End Get
     End Property
 
@@ -346,7 +346,7 @@ Partial Public Class GroupMemberViewModel
                 ' A nonzero sample keeps the control visible and formatted at design time.
                 Return CType(1.0F, Single)
             End If
-            Return Term3InvoiceLineID_DLInvoiceLineLK?.MultiDiscountValue
+            Return If(Term3InvoiceLineID_DLInvoiceLineLK?.MultiDiscountValue, 0F)
         End Get
     End Property
 
