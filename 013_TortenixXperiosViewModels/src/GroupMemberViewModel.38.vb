@@ -404,7 +404,7 @@ Partial Public Class GroupMemberViewModel
     <VSEditor("tblRemission", "AvailableForSchoolsPortal")> Public ReadOnly Property Remission_AvailableForSchoolsPortal As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then Return False
-            Return Remission_RemissionLK?.AvailableForSchoolsPortal
+            Return (Remission_RemissionLK?.AvailableForSchoolsPortal).GetValueOrDefault()
         End Get
     End Property
     Public ReadOnly Property Remission_AvailableForSchoolsPortal_Label As String
@@ -436,7 +436,7 @@ Partial Public Class GroupMemberViewModel
     <VSEditor("tblRemission", "RequestEvidence")> Public ReadOnly Property Remission_RequestEvidence As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then Return False
-            Return Remission_RemissionLK?.RequestEvidence
+            Return (Remission_RemissionLK?.RequestEvidence).GetValueOrDefault()
         End Get
     End Property
     Public ReadOnly Property Remission_RequestEvidence_Label As String
@@ -732,7 +732,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' Design-mode placeholder value.
             If Bootstrapper.IsDesignMode = True Then Return 1
-            Return Remission_RemissionLK?.FromSchoolYear
+            Return (Remission_RemissionLK?.FromSchoolYear).GetValueOrDefault()
         End Get
     End Property
     Public ReadOnly Property Remission_FromSchoolYear_Label As String
@@ -768,7 +768,7 @@ Partial Public Class GroupMemberViewModel
     <VSEditor("tblRemission", "ToSchoolYear")> Public ReadOnly Property Remission_ToSchoolYear As Byte
         Get
             If Bootstrapper.IsDesignMode = True Then Return 1
-            Return Remission_RemissionLK?.ToSchoolYear
+            Return (Remission_RemissionLK?.ToSchoolYear).GetValueOrDefault()
         End Get
     End Property
 End Class
