@@ -41,7 +41,7 @@ Partial Public Class GroupMemberViewModel
                         Case "M"
                             Return "Modification Requested"
                         Case "R"
-                            Return "RequestedCancellation"
+                            Return "Requested Cancellation"
                         Case "S"
                             Return "Transferred to Study"
                         ' Any code not listed above shows as empty text, the same as a missing
