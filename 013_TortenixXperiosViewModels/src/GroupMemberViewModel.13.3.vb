@@ -74,7 +74,7 @@ Partial Public Class GroupMemberViewModel
                 Case "G" : Return "Transferred to Group"
                 Case "I" : Return "Invited"
                 Case "M" : Return "Modification Requested"
-                Case "R" : Return "RequestedCancellation"
+                Case "R" : Return "Requested Cancellation"
                 Case "S" : Return "Transferred to Study"
             End Select
             ' An unrecognised status code lands here and displays as blank.
