@@ -20,10 +20,9 @@ Partial Public Class ExamSessionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ElseIf (Not ItemModel Is Nothing) Then
-                ' ItemModel.ExamSession is read through .Value, so it must hold a value whenever
-                ' ItemModel is set. Nullable.Value on an empty value throws
-                ' InvalidOperationException. The setter reads it the same way before any change.
-                Return ItemModel.ExamSession.Value
+                ' ItemModel.ExamSession may still be empty on a new record, so an empty value is
+                ' returned as the default Guid. The setter reads it the same way before any change.
+                Return ItemModel.ExamSession.GetValueOrDefault()
             ElseIf (Not LKExamSessionApplicantViewModel Is Nothing) Then
                 Return LKExamSessionApplicantViewModel.GetValue(Of Guid)("ExamSession")
             Else
@@ -38,7 +37,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If (Not ItemModel Is Nothing) Then
                 ' This is captured before ChangePropertyValue so that PropertyModified receives
                 ' the value that was replaced.
-                Dim oldValue As Guid = ItemModel.ExamSession.Value
+                Dim oldValue As Guid = ItemModel.ExamSession.GetValueOrDefault()
                 If ChangePropertyValue(ItemModel.ExamSession, value, "ExamSession") Then
                     RaisePropertyChanged("ExamSession")
                     ' The related ExamSession_ExamSessionLK property is raised with the key, so
