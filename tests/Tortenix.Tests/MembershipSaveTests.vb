@@ -34,8 +34,10 @@ Public Class MembershipSaveTests
         Dim GroupID = Guid.NewGuid
         Dim MemberID = Guid.NewGuid
         Dim Row As New LKGroupMemberModel With {.GroupMemberID = MemberID}
-        Dim Member As New GroupMemberViewModel(Card.PupilActivityViewModelCollection, True, New GroupMemberModel With {.GroupMemberID = MemberID, .GroupID = GroupID, .PupilID = PupilID, .ServiceType = ServiceTypeID, .Status = "A", .VATCode = VATCodeID},
+        Dim Member As New GroupMemberViewModel(Card.PupilActivityViewModelCollection, True, New GroupMemberModel With {.GroupMemberID = MemberID, .PupilID = PupilID, .ServiceType = ServiceTypeID, .Status = "A", .VATCode = VATCodeID},
                                                New LKGroupMemberViewModel With {.LKGroupMemberModel = Row})
+        ' The new membership's group is picked on the card.
+        Member.GroupID = GroupID
 
         Dim Saved = Await Member.SaveDataAsync()
 
