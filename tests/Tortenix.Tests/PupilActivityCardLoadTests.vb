@@ -6,9 +6,9 @@ Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports Xunit
 
 ' The loaders of the pupil activities' cards: an audition application's items and booker, an exam
-' application's pupil and booker, an event booking's booker and a hire's term 4 and 6 invoice lines,
-' read against the data server's stand-in (records) and the local lookup store (lookup rows, as the
-' sync leaves them).
+' application's pupil and booker, an event booking's record and booker and a hire's term 4 and 6
+' invoice lines, read against the data server's stand-in (records) and the local lookup store
+' (lookup rows, as the sync leaves them).
 <Collection("LocalDatabase")>
 Public Class PupilActivityCardLoadTests
     Inherits XperiosStandInTests
@@ -110,6 +110,30 @@ Public Class PupilActivityCardLoadTests
 
         Assert.Equal(Booker.ContactID, Booking.Booker_ContactLK.ID)
         Assert.Empty(Platform.Errors)
+    End Function
+
+    <Fact>
+    Public Async Function EventBookingLoadsItsStoredRecordAndReportsOneThatIsNotStored() As Task
+        Await PickDatabaseAsync()
+        Dim Stored As New EventDelegateModel With {.EventDelegate = Guid.NewGuid, .EventID = Guid.NewGuid, .Booker = Booker.ContactID, .Status = "A", .VATCode = Guid.NewGuid}
+        Using Proxy As New EventDelegateProxy
+            Dim Saved = Await Proxy.UpdateEventDelegateModelAsync(Stored)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Dim Card = NewCard()
+        Dim Bookings As New EventDelegateViewModelCollection(Card, Card)
+        Dim Booking As New EventDelegateViewModel(Bookings, True, New EventDelegateModel With {.EventDelegate = Stored.EventDelegate})
+        Dim Missing As New EventDelegateViewModel(Bookings, True, New EventDelegateModel With {.EventDelegate = Guid.NewGuid})
+
+        Dim Read = Await Booking.EnsureItemLoadedAsync()
+        Dim NotRead = Await Missing.EnsureItemLoadedAsync()
+        Dim NotReadByKey = Await Missing.GetItemAsync(Guid.NewGuid)
+
+        Assert.True(Read.Success, Read.ErrorContext?.Message)
+        Assert.Equal(New Guid?(Booker.ContactID), Booking.ItemModel.Booker)
+        Assert.Contains("not found", NotRead.ErrorContext?.Message)
+        Assert.Contains("not found", NotReadByKey.ErrorContext?.Message)
+        Assert.False(NotRead.Success OrElse NotReadByKey.Success)
     End Function
 
     <Fact>
