@@ -16,7 +16,7 @@ Partial Public Class ActivityPlanAndImportTests
 
     ''' <summary>
     ''' A plan of the school added as the user adds one: linked to terms, with Sessions in the third
-    ''' term only, on Day at 10:00, committed.
+    ''' term only, on Day at 10:00 for 1 hour 20, committed.
     ''' </summary>
     Private Async Function CommitPlanAsync(Schedule As ActivityPlanViewModelCollection, Name As String, Day As DayOfWeek, Sessions As Integer) As Task(Of ActivityPlanYearViewModel)
         Assert.True((Await Within("AddActivityPlan", Schedule.ProcessCommandAsync("AddActivityPlan"))).CommandProcessed)
@@ -32,6 +32,8 @@ Partial Public Class ActivityPlanAndImportTests
         Year.Term3Sessions = Sessions
         Schedule.EditDiaryInfoViewModel.DayNo = Day
         Schedule.EditDiaryInfoViewModel.TimeHours = 10
+        ' One hour added to the new plan's 20 minutes.
+        Schedule.EditDiaryInfoViewModel.DurationHours = 1
         ' The list then picks the new plan in the background, as it shows it.
         Dim Selected As New TaskCompletionSource(Of Boolean)
         Dim OnSelected As ComponentModel.PropertyChangedEventHandler = Sub(Sender, e) If e.PropertyName = "ActivityPlanSelectedTab" AndAlso Schedule.CurrentListViewModel Is Plan Then Selected.TrySetResult(True)
@@ -76,6 +78,7 @@ Partial Public Class ActivityPlanAndImportTests
                 Assert.All(Sessions, Sub(x)
                                          Assert.Equal(School.ContactID, x.Owner)
                                          Assert.Equal(Summer.AcademicYearTerm, x.AcademicYearTerm)
+                                         Assert.Equal(80, x.Duration)
                                      End Sub)
             End Using
         Next
