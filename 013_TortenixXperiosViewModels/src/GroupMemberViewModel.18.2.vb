@@ -393,7 +393,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property InviteAuditionApplicant_PaidValue As Decimal
         Get
             ' The design value 1 makes the formatted text non-empty in the designer.
-            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, 1, InviteAuditionApplicant_AuditionApplicantLK?.PaidValue)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, 1, If(InviteAuditionApplicant_AuditionApplicantLK?.PaidValue, 0D))
         End Get
     End Property
 
@@ -466,6 +466,7 @@ Partial Public Class GroupMemberViewModel
                     ' Only an item whose ID equals the current key counts as loaded. A match is
                     ' returned at once and no load is started.
                     If (m_Booker_BookerLK.ID <> Booker.Value) Then
+                        m_Booker_BookerLK = Nothing
                     Else
                         Return m_Booker_BookerLK
                     End If
@@ -473,7 +474,7 @@ Partial Public Class GroupMemberViewModel
 
                 ' The load is started on another task and not awaited, so this read never blocks.
                 ' The getter falls through and returns whatever the field holds now. That is
-                ' Nothing on a first read, or the item for the previous key after Booker changed.
+                ' Nothing until the item for the current key has been loaded.
                 Task.Run(AddressOf EnsureBooker_BookerLKLoadedAsync)
             Else
                 ' With no key there is nothing to look up, so any held item is dropped and Nothing
@@ -572,7 +573,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Booker_Individual As Boolean
         Get
             ' In design mode this reads False without touching the lookup.
-            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, False, Booker_BookerLK?.Individual)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, False, If(Booker_BookerLK?.Individual, False))
         End Get
     End Property
 
@@ -612,7 +613,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' The design value 1 is non-zero, so the field stays visible under NotEmpty in the
             ' designer.
-            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, 1, Booker_BookerLK?.ContactCategory)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, 1, If(Booker_BookerLK?.ContactCategory, 0))
         End Get
     End Property
 

@@ -321,7 +321,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' Design-mode placeholder value.
             If Bootstrapper.IsDesignMode = True Then Return 1
-            Return Remission_RemissionLK?.RemissionValue
+            Return (Remission_RemissionLK?.RemissionValue).GetValueOrDefault()
         End Get
     End Property
     Public ReadOnly Property Remission_RemissionValue_Formatted As String
@@ -371,7 +371,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' In design mode the Boolean fields return False.
             If Bootstrapper.IsDesignMode = True Then Return False
-            Return Remission_RemissionLK?.AvailableOnline
+            Return (Remission_RemissionLK?.AvailableOnline).GetValueOrDefault()
         End Get
     End Property
     Public ReadOnly Property Remission_AvailableOnline_Label As String
@@ -404,7 +404,7 @@ Partial Public Class GroupMemberViewModel
     <VSEditor("tblRemission", "AvailableForSchoolsPortal")> Public ReadOnly Property Remission_AvailableForSchoolsPortal As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then Return False
-            Return Remission_RemissionLK?.AvailableForSchoolsPortal
+            Return (Remission_RemissionLK?.AvailableForSchoolsPortal).GetValueOrDefault()
         End Get
     End Property
     Public ReadOnly Property Remission_AvailableForSchoolsPortal_Label As String
@@ -436,7 +436,7 @@ Partial Public Class GroupMemberViewModel
     <VSEditor("tblRemission", "RequestEvidence")> Public ReadOnly Property Remission_RequestEvidence As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then Return False
-            Return Remission_RemissionLK?.RequestEvidence
+            Return (Remission_RemissionLK?.RequestEvidence).GetValueOrDefault()
         End Get
     End Property
     Public ReadOnly Property Remission_RequestEvidence_Label As String
@@ -506,7 +506,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' Design-mode placeholder value.
             If Bootstrapper.IsDesignMode = True Then Return 1
-            Return Remission_RemissionLK?.ServiceTypeCategoryGroup
+            Return (Remission_RemissionLK?.ServiceTypeCategoryGroup).GetValueOrDefault()
         End Get
     End Property
     Public ReadOnly Property Remission_ServiceTypeCategoryGroup_Formatted As String
@@ -732,7 +732,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' Design-mode placeholder value.
             If Bootstrapper.IsDesignMode = True Then Return 1
-            Return Remission_RemissionLK?.FromSchoolYear
+            Return (Remission_RemissionLK?.FromSchoolYear).GetValueOrDefault()
         End Get
     End Property
     Public ReadOnly Property Remission_FromSchoolYear_Label As String
@@ -768,7 +768,7 @@ Partial Public Class GroupMemberViewModel
     <VSEditor("tblRemission", "ToSchoolYear")> Public ReadOnly Property Remission_ToSchoolYear As Byte
         Get
             If Bootstrapper.IsDesignMode = True Then Return 1
-            Return Remission_RemissionLK?.ToSchoolYear
+            Return (Remission_RemissionLK?.ToSchoolYear).GetValueOrDefault()
         End Get
     End Property
 End Class
