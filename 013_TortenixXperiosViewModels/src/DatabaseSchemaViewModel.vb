@@ -116,10 +116,12 @@ Public Class DatabaseSchemaViewModel
                 ChildName = ChildName.Substring(2)
                 ChildName = CoreFunctions.GetLabel(ChildName)
                 ChildName = CoreFunctions.Plural(ChildName)
+            Else
+                ChildName = CoreFunctions.Plural(ChildName)
             End If
             Dim NavProp As New NavigationProperty With {
                 .Association = Relationship.RelationshipName,
-                .Name = Relationship.ParentColumnName & " to " & If(Relationship.ChildTableName.Substring(3).StartsWith("DL"), ChildName, CoreFunctions.Plural(ChildName)),
+                .Name = Relationship.ParentColumnName & " to " & ChildName,
                 .FromRole = Relationship.ParentTableName,
                 .ToRole = Relationship.ChildTableName,
                 .ParentColumnName = Relationship.ParentColumnName,
