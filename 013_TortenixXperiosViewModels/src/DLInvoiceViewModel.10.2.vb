@@ -74,7 +74,8 @@ Partial Public Class DLInvoiceViewModel
                 ' from the previous type or year is not kept. With no term available it is
                 ' left as it is.
                 If InvoiceType = 2 Then
-                    If AvailableAcademicYearTermLK.Count > 0 Then AcademicYearTerm = AvailableAcademicYearTermLK.FirstOrDefault.ID
+                    Dim Terms = AvailableAcademicYearTermLK
+                    If Terms.Count > 0 Then AcademicYearTerm = Terms.FirstOrDefault.ID
                 End If
                 ' The service types a line may use depend on the invoice type, so the current
                 ' line's list is refreshed and its service type reset to the first entry,
@@ -89,7 +90,8 @@ Partial Public Class DLInvoiceViewModel
                 ' term is reset from it.
                 Me.RaisePropertyChanged("AvailableAcademicYearTermLK")
                 If InvoiceType = 2 Then
-                    If AvailableAcademicYearTermLK.Count > 0 Then AcademicYearTerm = AvailableAcademicYearTermLK.FirstOrDefault.ID
+                    Dim Terms = AvailableAcademicYearTermLK
+                    If Terms.Count > 0 Then AcademicYearTerm = Terms.FirstOrDefault.ID
                 End If
         End Select
         ' Base handling runs after the dependent fields are reset, then the summary values are
