@@ -281,22 +281,10 @@ Public Class BusManGroupMemberListViewModel
             If Me.ChangePropertyValue(Of KeyValuePair(Of String, String))(Me.m_SelectedFilter, Value) Then
                 ' The load is not awaited, so the change notification below is raised before the
                 ' members for the new status have been read.
-                Me.QueueFilterLoad()
+                Me.RunLoadInTurn(AddressOf Me.SetFilterAsync)
                 RaisePropertyChanged("SelectedFilter")
             End If
         End Set
     End Property
-
-    Private ReadOnly m_FilterLoadLock As New System.Threading.SemaphoreSlim(1, 1)
-    ' Runs filter loads one after another on the calling context. Exceptions are raised on the
-    ' calling context.
-    Private Async Sub QueueFilterLoad()
-        Await Me.m_FilterLoadLock.WaitAsync()
-        Try
-            Await Me.SetFilterAsync()
-        Finally
-            Me.m_FilterLoadLock.Release()
-        End Try
-    End Sub
 
 End Class

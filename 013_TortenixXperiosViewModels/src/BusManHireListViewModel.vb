@@ -178,18 +178,6 @@ Public Class BusManHireListViewModel
 
     Private m_SelectedFilter As KeyValuePair(Of String, String)
 
-    Private ReadOnly m_FilterLoadLock As New System.Threading.SemaphoreSlim(1, 1)
-    ' Runs filter loads one after another on the calling context, so the rows of two statuses
-    ' are never mixed.
-    Private Async Sub ApplyFilter()
-        Await m_FilterLoadLock.WaitAsync()
-        Try
-            Await SetFilterAsync()
-        Finally
-            m_FilterLoadLock.Release()
-        End Try
-    End Sub
-
     Private Async Function SetFilterAsync() As Task
         Dim filterValue As String = SelectedFilter.Value
         Dim callResult = Await PupilActivityViewModelCollection.HireLookupByStatusAsync(filterValue)
@@ -282,7 +270,7 @@ Public Class BusManHireListViewModel
             If ChangePropertyValue(m_SelectedFilter, value) Then
                 ' The filter load is started on the calling thread and not awaited, so the setter
                 ' returns at once and PropertyChanged is raised before the hire lookup finishes.
-                ApplyFilter()
+                RunLoadInTurn(AddressOf SetFilterAsync)
                 RaisePropertyChanged()
             End If
         End Set

@@ -402,8 +402,6 @@ Public Class BusManTuitionApplicantListViewModel
 
     Private m_FilterList As List(Of KeyValuePair(Of String, String))
 
-    Private ReadOnly m_FilterLoadLock As New System.Threading.SemaphoreSlim(1, 1)
-
     Private m_SelectedFilter As KeyValuePair(Of String, String)
     Public Property SelectedFilter As KeyValuePair(Of String, String)
         Get
@@ -413,21 +411,11 @@ Public Class BusManTuitionApplicantListViewModel
             If ChangePropertyValue(m_SelectedFilter, Value, "") Then
                 ' The reload is not awaited. The setter returns and raises the change before
                 ' the list is replaced; loads run one after another on the calling thread.
-                ReloadFilter()
+                RunLoadInTurn(AddressOf SetFilterAsync)
                 RaisePropertyChanged("SelectedFilter")
             End If
         End Set
     End Property
-
-    Private Async Sub ReloadFilter()
-        ' Loads run one at a time, and each reads the current SelectedFilter when it starts.
-        Await m_FilterLoadLock.WaitAsync()
-        Try
-            Await SetFilterAsync()
-        Finally
-            m_FilterLoadLock.Release()
-        End Try
-    End Sub
 
 
 #End Region

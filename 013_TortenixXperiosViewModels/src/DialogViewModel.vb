@@ -374,4 +374,19 @@ Public MustInherit Class DialogViewModel
 
     End Function
 
+    Private ReadOnly m_LoadInTurnLock As New System.Threading.SemaphoreSlim(1, 1)
+    ''' <summary>
+    ''' Starts a load without waiting for it. Loads started this way run one after another on the
+    ''' calling context, so the rows of two loads are never mixed, and their exceptions are raised
+    ''' there.
+    ''' </summary>
+    Protected Async Sub RunLoadInTurn(Load As Func(Of Task))
+        Await m_LoadInTurnLock.WaitAsync()
+        Try
+            Await Load()
+        Finally
+            m_LoadInTurnLock.Release()
+        End Try
+    End Sub
+
 End Class
