@@ -11,13 +11,7 @@ Partial Public Class LedgerAndSLATests
     Public Async Function InvoiceListsItsAllocatedTransactionsByDateAndARejectedRefundOnlyWhenAsked() As Task
         Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Await StoreAcademicYearAsync()
-        Dim Debtor As New ContactModel With {.ContactName = "Lea Marsh", .Individual = True, .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategoryDebtor}
-        Using Proxy As New ContactProxy
-            Assert.True((Await Proxy.UpdateContactModelAsync(Debtor)).Success)
-        End Using
-        Using Proxy As New DebtorProxy
-            Assert.True((Await Proxy.UpdateDebtorModelAsync(New DebtorModel With {.Debtor = Debtor.ContactID, .ContactModel = Debtor})).Success)
-        End Using
+        Dim Debtor = Await StoreDebtorAsync("Lea Marsh")
         Dim Fees As New DLInvoiceModel With {.TransNo = 5, .TransDate = Date.Today.AddDays(-10), .Debtor = Debtor.ContactID, .TransValue = 120, .Status = "N", .InvoiceHeading = "Lessons"}
         Dim Other As New DLInvoiceModel With {.TransNo = 6, .TransDate = Date.Today.AddDays(-9), .Debtor = Debtor.ContactID, .TransValue = 80, .Status = "N", .InvoiceHeading = "Exams"}
         Using Proxy As New DLInvoiceProxy

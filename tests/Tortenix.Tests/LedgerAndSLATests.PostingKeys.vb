@@ -16,13 +16,7 @@ Partial Public Class LedgerAndSLATests
     Private Async Function OpenDebtorInvoiceAsync(Name As String, TabIndex As DebtorViewModel.TabIndexEnum, Optional WithPlan As Boolean = False) As Task(Of (Card As ContactViewModel, Debtor As ContactModel, Invoice As DLInvoiceModel))
         Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim Year = Await StoreAcademicYearAsync()
-        Dim Debtor As New ContactModel With {.ContactName = Name, .Email = "payer@example.org", .Individual = True, .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategoryDebtor}
-        Using Proxy As New ContactProxy
-            Assert.True((Await Proxy.UpdateContactModelAsync(Debtor)).Success)
-        End Using
-        Using Proxy As New DebtorProxy
-            Assert.True((Await Proxy.UpdateDebtorModelAsync(New DebtorModel With {.Debtor = Debtor.ContactID, .ContactModel = Debtor})).Success)
-        End Using
+        Dim Debtor = Await StoreDebtorAsync(Name, "payer@example.org")
         Dim Plan As New PaymentScheduleModel With {.Debtor = Debtor.ContactID, .AcademicYear = Year.AcademicYear, .InstallmentOption = "M", .Status = "A"}
         If WithPlan Then
             Using Proxy As New PaymentScheduleProxy
