@@ -391,8 +391,6 @@ Partial Public Class GroupMemberViewModel
             Dim oldV As Boolean = TransferedFrom.HasValue
             If value = False Then
                 TransferedFrom = Nothing
-            Else
-                TransferedFrom = Nothing
             End If
             RaisePropertyChanged("TransferedFrom_IsChecked")
             RaisePropertyChanged("TransferedFrom_Visible")
