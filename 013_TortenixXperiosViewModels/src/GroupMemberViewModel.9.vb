@@ -782,7 +782,7 @@ Partial Public Class GroupMemberViewModel
             End If
             ' This reads the invite lookup, not the applicant lookup used above. Until that lookup
             ' is set, the value comes back as Nothing.
-            Return InviteAuditionApplicant_AuditionApplicantLK?.Audition
+            Return If(InviteAuditionApplicant_AuditionApplicantLK?.Audition, Guid.Empty)
         End Get
     End Property
     Public ReadOnly Property InviteAuditionApplicant_Audition_Label As String
