@@ -384,6 +384,7 @@ Partial Public Class GroupMemberViewModel
         If Me.zz_LKLoadStarted_ProgressedFrom_GroupMemberLK = True Then : Return : End If
         Me.zz_LKLoadStarted_ProgressedFrom_GroupMemberLK = True
 
+        Try
         Dim blnReload As Boolean = False
         ' A reload is needed when nothing has been loaded yet, when the cache is empty, or when
         ' the cached record's ID no longer matches ProgressedFrom, for example after
@@ -406,8 +407,10 @@ Partial Public Class GroupMemberViewModel
             Me.zz_LKLoaded_ProgressedFrom_GroupMemberLK = True
             Me.zz_LK_ProgressedFrom_GroupMemberLK_Loading = False
         End If
-        ' Clearing the flag lets a later change of ProgressedFrom trigger a new load.
-        Me.zz_LKLoadStarted_ProgressedFrom_GroupMemberLK = False
+        Finally
+            ' Clearing the flag lets a later change of ProgressedFrom trigger a new load.
+            Me.zz_LKLoadStarted_ProgressedFrom_GroupMemberLK = False
+        End Try
     End Function
 
 #End Region
