@@ -1039,7 +1039,7 @@ Public Class GroupMember_FeeCalculationViewModel
     End Get
     Set(value As Boolean)
       Dim OldValue = Me.Debtor.HasValue
-      If value Then Me.Debtor = Nothing Else Me.Debtor = Nothing
+      If Not value Then Me.Debtor = Nothing
       RaisePropertyChanged("Debtor_IsChecked")
       RaisePropertyChanged("Debtor_Visible")
       PropertyModified("Debtor_IsChecked", OldValue, True)
