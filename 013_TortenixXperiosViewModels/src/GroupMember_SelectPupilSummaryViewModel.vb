@@ -692,7 +692,7 @@ Partial Public Class GroupMember_SelectPupilSummaryViewModel
         End Get
         Set(value As Boolean)
             Dim Old As Boolean = PupilID.HasValue
-            If value = False Then PupilID = Nothing Else PupilID = Nothing
+            If value = False Then PupilID = Nothing
             RaisePropertyChanged("PupilID_IsChecked")
             RaisePropertyChanged("PupilID_Visible")
             PropertyModified(Of Boolean)("PupilID_IsChecked", Old, True)
