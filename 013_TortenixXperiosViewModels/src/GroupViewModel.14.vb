@@ -528,9 +528,9 @@ Partial Public Class GroupViewModel
                 Return False
             End If
 
-            ' Visual Basic converts a Nothing Boolean? to False. With no teacher loaded this
+            ' A Nothing result is replaced with False. With no teacher loaded this
             ' therefore reads as communication not blocked.
-            Return Me.TeacherID_TeacherLK?.BlockAllCommunication
+            Return If(Me.TeacherID_TeacherLK?.BlockAllCommunication, False)
         End Get
     End Property
 
@@ -628,9 +628,9 @@ Partial Public Class GroupViewModel
                 Return 1D
             End If
 
-            ' With no VAT code loaded, the Nothing result converts to 0D. The _Visible check below
+            ' With no VAT code loaded, the Nothing result is replaced with 0D. The _Visible check below
             ' then treats it as a zero rate.
-            Return Me.VATCode_VATCodeLK?.VATRate
+            Return If(Me.VATCode_VATCodeLK?.VATRate, 0D)
         End Get
     End Property
 
@@ -833,7 +833,7 @@ Partial Public Class GroupViewModel
         End Get
         Set(ByVal value As PupilActivityViewModelCollection)
             If Me.ChangePropertyValue(m_GroupMemberViewModelCollection, value) Then
-                Me.RaisePropertyChanged("GroupMemberViewModelCollection")
+                Me.RaisePropertyChanged("PupilActivityViewModelCollection")
             End If
         End Set
     End Property
