@@ -115,7 +115,9 @@ Partial Public Class GroupViewModel
 
           Me.PupilActivityLoaded = True
 
-          Await LoadGroupMembersAsync()
+          Dim _ser As ServerReplyContext = Await LoadGroupMembersAsync()
+
+          If Not _ser.Success Then Me.PupilActivityLoaded = False : DisplayErrorMessage("Load Members", _ser.ErrorContext, True, Nothing)
 
           Me.PupilActivityViewModelCollection.RefreshCollectionList(SetCurrentRecordEnum.KeepCurrent)
 
@@ -133,7 +135,9 @@ Partial Public Class GroupViewModel
 
           Me.PupilActivityLoaded = True
 
-          Await LoadGroupMembersAsync()
+          Dim _ser As ServerReplyContext = Await LoadGroupMembersAsync()
+
+          If Not _ser.Success Then Me.PupilActivityLoaded = False : DisplayErrorMessage("Load Members", _ser.ErrorContext, True, Nothing)
 
           Me.PupilActivityViewModelCollection.OnPupilActivityListTab = True
 
