@@ -109,11 +109,12 @@ Partial Public Class GroupViewModel
 
             ' On delete, the lookup entry is removed and the selection adjusted before the server
             ' delete is awaited, so the list changes whatever the server then replies.
-            If Not LKGroupViewModelCollection Is Nothing Then
+            If Not LKGroupViewModelCollection Is Nothing AndAlso Not LKGroupViewModelCollection.VMLK Is Nothing Then
                 DeletedLKGroupVM = LKGroupViewModelCollection.VMLK.Where(Function(i)
                                                                              Return i.ID = Me.GroupID
                                                                          End Function).FirstOrDefault
 
+                If Not DeletedLKGroupVM Is Nothing Then
                 Dim LKGroupModel = DeletedLKGroupVM.LKGroupModel
 
 
@@ -127,6 +128,7 @@ Partial Public Class GroupViewModel
                 Else
 
                     Await LKGroupViewModelCollection.SetSelectedAsync(-1)
+                End If
                 End If
             End If
 
