@@ -10,6 +10,8 @@ Partial Public Class GroupViewModel
 
 #Region "Async Lookups Enumeration"
 
+    Private ReadOnly _lookupsLoadLock As New System.Threading.SemaphoreSlim(1, 1)
+
     ''' <summary>
     ''' Fills the thirteen lookup lists once per instance, one server call after another, then
     ''' calls LoadLookupsCompletedAsync. The result is always True. A failed lookup only leaves
@@ -17,10 +19,13 @@ Partial Public Class GroupViewModel
     ''' </summary>
     Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
 
+        Await _lookupsLoadLock.WaitAsync()
+        Try
+
         If Not Me.LookupsLoaded Then
 
             ' The flag is set before the first await. A second call made while this one is
-            ' still waiting on the server skips every fetch and goes straight to
+            ' still waiting on the server waits for it to finish before going on to
             ' LoadLookupsCompletedAsync.
             Me.LookupsLoaded = True ' Set this as soon as its safe
 
@@ -362,8 +367,15 @@ Partial Public Class GroupViewModel
 
         End If
 
-        ' Runs on every call, including when the lookups were loaded earlier and when a
-        ' concurrent call is still loading them.
+        Catch
+            Me.LookupsLoaded = False
+            Throw
+        Finally
+            _lookupsLoadLock.Release()
+        End Try
+
+        ' Runs on every call, including when the lookups were loaded earlier; a concurrent
+        ' call reaches this only after the loading call has finished.
         Await LoadLookupsCompletedAsync()
 
         ' Returned even when every lookup failed; each failure appears only as an empty list.
