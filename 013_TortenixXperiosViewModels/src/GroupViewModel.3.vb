@@ -893,7 +893,7 @@ Partial Public Class GroupViewModel
                     ' In ViewMode 0 the visibility of this field depends on TeacherID.HasValue, so
                     ' it is re-raised with the value.
                     RaisePropertyChanged("TeacherID_Visible")
-                    RaisePropertyChanged("TeacherID_TeacherIDLK")
+                    RaisePropertyChanged("TeacherID_TeacherLK")
                 End If
                 PropertyModified(Of Guid?)("TeacherID", oldValue, True)
             End If
