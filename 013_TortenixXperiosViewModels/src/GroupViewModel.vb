@@ -448,7 +448,7 @@ Partial Public Class GroupViewModel
                 If ChangePropertyValue(ItemModel.AdditionalInformationForm, value, "AdditionalInformationForm") = True Then
                     RaisePropertyChanged("AdditionalInformationForm")
                     RaisePropertyChanged("AdditionalInformationForm_Visible")
-                    RaisePropertyChanged("AdditionalInformationForm_AdditionalInformationFormLK")
+                    RaisePropertyChanged("AdditionalInformationForm_TortenixFormLK")
                 End If
                 PropertyModified("AdditionalInformationForm", oldValue, True)
             End If
