@@ -1574,11 +1574,9 @@ Partial Public Class Group_ProgressGroupMembersViewModel
 
                     If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit_Search Then
 
-                        ' With no school year set, comparing Nothing with 0 gives Nothing rather
-                        ' than False, and If treats that as False. So an empty year falls to the
-                        ' Else branch and the field stays visible in search mode. Only a stored
-                        ' year of 0 hides it.
-                        If Me.PupilSchoolYear = 0 Then
+                        ' An empty school year reads as 0 here, so both an empty year and a
+                        ' stored year of 0 hide the field in search mode.
+                        If Me.PupilSchoolYear.GetValueOrDefault() = 0 Then
                             Return False
                         Else
                             Return True
