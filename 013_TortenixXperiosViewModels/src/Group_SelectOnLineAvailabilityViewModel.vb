@@ -110,8 +110,6 @@ Public Class Group_SelectOnLineAvailabilityViewModel
             Dim OldValue As Boolean = (ActivityLevel.HasValue)
             If value = False Then
                 ActivityLevel = Nothing
-            Else
-                ActivityLevel = Nothing
             End If
             ' Raised by hand, because the ActivityLevel setter only raises ActivityLevel and
             ' ActivityLevel_Visible and never this property.
@@ -219,8 +217,6 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Set(value As Boolean)
             Dim OldValue As Boolean = (ActivitySection.HasValue)
             If value = False Then
-                ActivitySection = Nothing
-            Else
                 ActivitySection = Nothing
             End If
             ' Raised by hand, because the ActivitySection setter does not raise this property.
