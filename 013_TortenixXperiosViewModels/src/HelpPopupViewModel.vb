@@ -50,6 +50,10 @@ Public Class HelpPopupViewModel
         Set(value As Boolean)
             If ChangePropertyValue(m_DisplayState, value) Then
                 RaisePropertyChanged()
+                If value Then
+                    HelpTimer.Stop()
+                    HelpTimer.Start()
+                End If
             End If
         End Set
         Get
@@ -69,7 +73,7 @@ Public Class HelpPopupViewModel
                 ' Integer division truncates. For 300 characters, 5 + 300 \ 15 = 25 seconds. For
                 ' 60 characters, 5 + 4 = 9, which is raised to the 10 second minimum; texts of 75
                 ' characters or more exceed that minimum.
-                Dim Secs As Integer = DisplayDelay + HelpText.Length \ DisplayCharsPerSecond
+                Dim Secs As Integer = DisplayDelay + Len(HelpText) \ DisplayCharsPerSecond
                 If Secs < DisplayPeriodConst Then
                     DisplayPeriod = DisplayPeriodConst
                 Else
