@@ -123,6 +123,7 @@ Partial Public Class HireViewModel
                     End If
                 End If
 
+                If Not m_ActivityRate_ActivityRateLK Is Nothing AndAlso m_ActivityRate_ActivityRateLK.ID <> ActivityRate Then m_ActivityRate_ActivityRateLK = Nothing
                 ' This branch is empty on purpose. The cached view model already matches
                 ' ActivityRate, so the list scan is skipped.
                 If Not m_ActivityRate_ActivityRateLK Is Nothing AndAlso m_ActivityRate_ActivityRateLK.ID = ActivityRate Then
