@@ -408,7 +408,7 @@ Partial Public Class HireViewModel
                 Return 1
             End If
     
-            Return Debtor_DebtorLK?.DDAmount
+            Return If(Debtor_DebtorLK?.DDAmount, 0D)
         End Get
     End Property
     
@@ -619,7 +619,7 @@ Partial Public Class HireViewModel
                 Return 1
             End If
     
-            Return Debtor_DebtorLK?.DDSubmittedAmount
+            Return If(Debtor_DebtorLK?.DDSubmittedAmount, 0D)
         End Get
     End Property
     
