@@ -51,7 +51,7 @@ Partial Public Class HireViewModel
             Else
                 ' ?. keeps the read from throwing NullReferenceException when
                 ' Term3InvoiceLineID_DLInvoiceLineLK is Nothing.
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.RemissionAmt
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.RemissionAmt, 0D)
             End If
         End Get
     End Property
@@ -173,7 +173,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.DiscountCodeAmt
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.DiscountCodeAmt, 0D)
             End If
         End Get
     End Property
@@ -396,7 +396,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.SiblingDiscountValue
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.SiblingDiscountValue, 0.0F)
             End If
         End Get
     End Property
@@ -453,7 +453,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.SiblingDiscount
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.SiblingDiscount, 0D)
             End If
         End Get
     End Property
@@ -559,7 +559,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.MultiDiscountValue
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.MultiDiscountValue, 0.0F)
             End If
         End Get
     End Property
@@ -617,7 +617,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.MultiDiscount
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.MultiDiscount, 0D)
             End If
         End Get
     End Property
@@ -673,7 +673,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.Discount
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.Discount, 0D)
             End If
         End Get
     End Property
@@ -729,7 +729,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.GoodsValue
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.GoodsValue, 0D)
             End If
         End Get
     End Property
@@ -785,7 +785,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.VATValue
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.VATValue, 0D)
             End If
         End Get
     End Property
