@@ -227,7 +227,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return ProgressedFrom_HireLK?.LinkedHire
+                Return If(ProgressedFrom_HireLK?.LinkedHire, False)
             End If
         End Get
     End Property
@@ -768,7 +768,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                Return ProgressedFrom_HireLK?.VATCode
+                Return If(ProgressedFrom_HireLK?.VATCode, System.Guid.Empty)
             End If
         End Get
     End Property
@@ -961,7 +961,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return ProgressedFrom_HireLK?.Individual
+                Return If(ProgressedFrom_HireLK?.Individual, False)
             End If
         End Get
     End Property
