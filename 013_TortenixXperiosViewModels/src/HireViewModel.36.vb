@@ -39,7 +39,7 @@ Partial Public Class HireViewModel
         End Get
         Set(value As Boolean)
             If Me.ChangePropertyValue(Me.m_InAwaitingProvidedView, value, "") Then
-                RaisePropertyChanged("InAwaitingProvidedView")
+                RaisePropertyChanged(NameOf(IsAwaitingProvide))
             End If
         End Set
     End Property
@@ -218,7 +218,7 @@ Partial Public Class HireViewModel
             If IsDesignMode = True Then
                 Return 1
             End If
-            Return Me.LKHireViewModel?.DepositHeld
+            Return If(Me.LKHireViewModel?.DepositHeld, 0D)
         End Get
     End Property
     Public Overrides ReadOnly Property DepositHeld_Formatted As String
@@ -236,7 +236,7 @@ Partial Public Class HireViewModel
 
     Public Overrides ReadOnly Property ProgressedTo As Guid?
         Get
-            Return LKHireViewModel.ProgressedTo
+            Return LKHireViewModel?.ProgressedTo
         End Get
     End Property
 
@@ -446,6 +446,7 @@ Partial Public Class HireViewModel
     Public Async Function LoadAssignmentsAsync() As Task(Of ServerReplyContext)
 
         If Me.ResourceAssignmentViewModelCollection IsNot Nothing Then
+            ResourceAssignmentsLoaded = True
             Return New ServerReplyContext(True)
         End If
 
