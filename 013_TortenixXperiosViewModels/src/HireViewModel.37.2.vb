@@ -62,7 +62,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.ProgressedFrom_HireLK?.Quantity
+                Return If(Me.ProgressedFrom_HireLK?.Quantity, 0)
             End If
         End Get
     End Property
@@ -439,7 +439,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.ProgressedFrom_HireLK?.VATRate
+                Return If(Me.ProgressedFrom_HireLK?.VATRate, 0)
             End If
         End Get
     End Property
@@ -490,7 +490,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.ProgressedFrom_HireLK?.Fee
+                Return If(Me.ProgressedFrom_HireLK?.Fee, 0)
             End If
         End Get
     End Property
@@ -578,7 +578,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.ProgressedFrom_HireLK?.RemissionAmt
+                Return If(Me.ProgressedFrom_HireLK?.RemissionAmt, 0)
             End If
         End Get
     End Property
