@@ -119,8 +119,8 @@ Partial Public Class HireViewModel
         Get
             If (Bootstrapper.IsDesignMode) Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ' ServiceType is nullable in the model but not here, so a loaded model with no
-            ' service type makes .Value throw an InvalidOperationException.
-            If (ItemModel IsNot Nothing) Then Return ItemModel.ServiceType.Value
+            ' service type returns an empty Guid.
+            If (ItemModel IsNot Nothing) Then Return ItemModel.ServiceType.GetValueOrDefault()
             ' With neither ItemModel nor LKHireViewModel set, the getter falls through and
             ' returns the default value, which is Nothing for the nullable and String
             ' properties.
@@ -128,9 +128,9 @@ Partial Public Class HireViewModel
         End Get
         Set(value As Guid)
             If (ItemModel Is Nothing) Then Exit Property
-            ' Calling .Value here fails the same way when the model has no service type,
-            ' before any change is applied.
-            Dim _oldValue As Guid = ItemModel.ServiceType.Value
+            ' When the model has no service type yet, the old value is read as an empty
+            ' Guid.
+            Dim _oldValue As Guid = ItemModel.ServiceType.GetValueOrDefault()
             ' The Guid is widened to Guid? to match the model field, so this setter can never
             ' clear the service type.
             If (ChangePropertyValue(Of Guid?)(ItemModel.ServiceType, value, NameOf(ServiceType))) Then ' Update underlying Data Model Value
