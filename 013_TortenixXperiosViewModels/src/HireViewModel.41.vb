@@ -177,6 +177,7 @@ Partial Public Class HireViewModel
                 If ChangePropertyValue(ItemModel.DeliveryVATValue, value, NameOf(DeliveryVATValue)) Then
                     RaisePropertyChanged(NameOf(DeliveryVATValue))
                     RaisePropertyChanged(NameOf(DeliveryVATValue_Formatted))
+                    RaisePropertyChanged(NameOf(DeliveryVATValue_Visible))
                 End If
                 ItemModel.MarkAsModified()
                 If Attached = True Then DirectCast(ParentCollection, ListBaseViewModelCollection(Of IPupilActivityViewModel)).Modified = True
@@ -209,9 +210,9 @@ Partial Public Class HireViewModel
                         Case TortenixCoreEnums.ViewModes.Edit
                             ' In Edit mode a zero VAT amount is hidden unless the user override
                             ' says Show. For example, 0 hides the field and 2.50 shows it. Every
-                            ' other view mode shows it. Setting DeliveryVATValue does not raise
-                            ' DeliveryVATValue_Visible, so this is re-read only when the view asks
-                            ' for it again.
+                            ' other view mode shows it. Setting DeliveryVATValue also raises
+                            ' DeliveryVATValue_Visible, so bound views re-read this when the value
+                            ' changes.
                             If DeliveryVATValue = 0 Then Return False
                             Return True
                         Case Else
