@@ -35,6 +35,7 @@ Partial Public Class HireViewModel
                     ' The list is searched only when nothing is cached or the cached ID no longer
                     ' matches LedgerCode. Repeated binding reads then cost no scan.
                     If m_LedgerCode_LedgerCodeLK Is Nothing OrElse m_LedgerCode_LedgerCodeLK.ID <> LedgerCode Then
+                        m_LedgerCode_LedgerCodeLK = Nothing
                         If ParentCollection IsNot Nothing Then
                             For Each itm In ParentCollection.LedgerCodeLK
                                 ' If the list holds the same ID more than once, the first item
