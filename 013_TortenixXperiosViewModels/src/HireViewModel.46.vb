@@ -62,8 +62,9 @@ Partial Public Class HireViewModel
             ' on every property read. A change of key forces a fresh search.
             If m_Remission_RemissionLK Is Nothing OrElse m_Remission_RemissionLK.ID <> Remission Then
                 ' This is a linear scan and the first matching ID wins. If the list has duplicate
-                ' IDs, later entries are never returned. The cache is only overwritten when a
-                ' match is found.
+                ' IDs, later entries are never returned. The cache is cleared first, so it stays
+                ' empty when no match is found.
+                m_Remission_RemissionLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each i In ParentCollection.RemissionLK
                         If i.ID = Remission Then
