@@ -69,6 +69,7 @@ Partial Public Class HireViewModel
             ' The cached item is reused only while its ID still equals ServiceType, so changing
             ' ServiceType forces a fresh search on the next read.
             If m_ServiceType_ServiceTypeLK Is Nothing OrElse m_ServiceType_ServiceTypeLK.ID <> ServiceType Then
+                m_ServiceType_ServiceTypeLK = Nothing
                 If ParentCollection IsNot Nothing Then
                     For Each item In ParentCollection.ServiceTypeLK
                         ' Exit For means the first item with a matching ID wins if the list holds
