@@ -86,6 +86,7 @@ Partial Public Class HireViewModel
             ' only scanned when nothing is cached or Subsidy has changed. Where two entries
             ' share an ID, the first one in list order wins.
             If m_Subsidy_SubsidyLK Is Nothing OrElse m_Subsidy_SubsidyLK.ID <> Subsidy Then
+                m_Subsidy_SubsidyLK = Nothing
                 If Me.ParentCollection IsNot Nothing Then
                     For Each child In Me.ParentCollection.SubsidyLK
                         If child.ID = Subsidy Then
