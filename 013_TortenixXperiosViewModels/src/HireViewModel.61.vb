@@ -390,7 +390,7 @@ Public Partial Class HireViewModel
         If ChangePropertyValue(ItemModel.AdditionalInformationForm, value, "AdditionalInformationForm") Then
           RaisePropertyChanged("AdditionalInformationForm")
           RaisePropertyChanged("AdditionalInformationForm_Visible")
-          RaisePropertyChanged("AdditionalInformationForm_AdditionalInformationFormLK")
+          RaisePropertyChanged("AdditionalInformationForm_TortenixFormLK")
         End If
         ItemModel.MarkAsModified()
         If Attached Then
