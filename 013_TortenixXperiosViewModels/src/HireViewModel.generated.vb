@@ -356,7 +356,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode = True Then Return 1D
             ' The property is a plain Decimal, not nullable, so 0 is the only empty value the
             ' visibility rule below can test for.
-            Return Debtor_DebtorLK?.DDAmount
+            Return If(Debtor_DebtorLK?.DDAmount, 0D)
         End Get
     End Property
     ReadOnly Property Debtor_DDAmount_Formatted As String
@@ -513,7 +513,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode = True Then Return 1D
             ' A plain Decimal like DDAmount, so an unset submitted amount can only reach the
             ' visibility rule as 0.
-            Return Debtor_DebtorLK?.DDSubmittedAmount
+            Return If(Debtor_DebtorLK?.DDSubmittedAmount, 0D)
         End Get
     End Property
     ReadOnly Property Debtor_DDSubmittedAmount_Formatted As String
