@@ -965,7 +965,7 @@ Public Class Hire_FeeCalculationViewModel
         End Get
         Set(value As Boolean)
             Dim PreviousValue As Boolean = Debtor.HasValue
-            If value = False Then Debtor = Nothing Else Debtor = Nothing
+            If value = False Then Debtor = Nothing
             RaisePropertyChanged(NameOf(Debtor_IsChecked))
             RaisePropertyChanged(NameOf(Debtor_Visible))
 
@@ -2386,7 +2386,7 @@ Public Class Hire_FeeCalculationViewModel
         End Get
         Set(value As Boolean)
             Dim PreviousValue As Boolean = ProgressedFrom.HasValue
-            If value = False Then ProgressedFrom = Nothing Else ProgressedFrom = Nothing
+            If value = False Then ProgressedFrom = Nothing
             RaisePropertyChanged(NameOf(ProgressedFrom_IsChecked))
             RaisePropertyChanged(NameOf(ProgressedFrom_Visible))
 
