@@ -242,9 +242,9 @@ Public Class Hire_GetActiveTermsViewModel
     End Property
     Public ReadOnly Property EarliestDate_ToolTip() As String
         Get
-            Dim Result As String = UserDefinedToolTip("StartDate")
+            Dim Result As String = UserDefinedToolTip("EarliestDate")
             If Result = "" Then
-                Result = "Enter StartDate"
+                Result = "Enter EarliestDate"
             End If
             Return Result
         End Get
