@@ -355,8 +355,6 @@ Public Class Hire_ProgressPupilHiresViewModel
             Dim ivOriginalValue As Boolean = Me.Debtor.HasValue
             If Value = False Then
                 Me.Debtor = Nothing
-            Else
-                Me.Debtor = Nothing
             End If
             ' Raised on every set, whether or not the checked state changed.
             RaisePropertyChanged("Debtor_IsChecked")
