@@ -869,8 +869,6 @@ Partial Public Class Hire_SelectPupilSummaryViewModel
             Dim testVar = Me.PupilID IsNot Nothing
             If Not value Then
                 Me.PupilID = Nothing
-            Else
-                Me.PupilID = Nothing
             End If
             ' These notifications fire on every assignment, even when the checked state has not
             ' changed.
