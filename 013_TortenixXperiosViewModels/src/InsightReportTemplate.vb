@@ -512,9 +512,9 @@ Public Class InsightSubReport
     ''' New sub report definition created from a current DataIdeas sub report design as used in a report
     ''' </summary>
     Public Sub New(ParentReport As InsightReportBase, ReportDesign As InsightSubReport)
-        ' SetDefaults runs after the base constructor, so its values replace anything the base
-        ' took from ReportDesign. ReportMode is set afterwards because SetDefaults resets it
-        ' to Designer.
+        ' SetDefaults runs after the base constructor, so the design values it resets, save the
+        ' margins and width, are copied again below. ReportMode is set afterwards because
+        ' SetDefaults resets it to Designer.
         MyBase.New(ReportDesign)
         Me.Parent = ParentReport
         Call Me.SetDefaults()
@@ -522,6 +522,12 @@ Public Class InsightSubReport
 
         ' Transfer Insight report properties to report controller view object
         Me.Name = ReportDesign.Name
+        Me.Background = ReportDesign.Background
+        Me.PageBorder = ReportDesign.PageBorder
+        Me.PageBorderStroke = ReportDesign.PageBorderStroke
+        Me.PageHeight = ReportDesign.PageHeight
+        Me.DisplayIfNoData = ReportDesign.DisplayIfNoData
+        Me.LinkFilter = ReportDesign.LinkFilter
     End Sub
 
     ''' <summary>
