@@ -64,9 +64,9 @@ Public Class InsightWorkspaceDataViewModel
 
   ReadOnly Property CurrentInsightDocumentViewModel As IInsightDocumentViewModel
     Get
-      ' A negative index means no tab is selected. An index at or past Count throws from the
-      ' collection indexer.
-      If InsightDocumentViewModelList Is Nothing OrElse SelectedTabIndex < 0 Then
+      ' A negative index means no tab is selected. An index at or past Count also returns
+      ' nothing.
+      If InsightDocumentViewModelList Is Nothing OrElse SelectedTabIndex < 0 OrElse SelectedTabIndex >= InsightDocumentViewModelList.Count Then
         Return Nothing
       Else
         Return InsightDocumentViewModelList(SelectedTabIndex)
