@@ -53,7 +53,9 @@ Public Class InsightViewModel
     End Get
     Set(value As ObservableCollection(Of IInsightWorkspaceViewModel))
       If Me.ChangePropertyValue(Me.m_InsightWorkspaceViewModels, value, "") = True Then
-        Me.RaisePropertyChanged("WorkspaceViewModels")
+        Me.RaisePropertyChanged("InsightWorkspaceViewModels")
+        Me.RaisePropertyChanged("DisplayWorkspaces")
+        Me.RaisePropertyChanged("DisplayWelcome")
       End If
     End Set
   End Property
@@ -449,6 +451,7 @@ Public Class InsightViewModel
       BaseViewModel.DisplayErrorMessage("Display Report", "There are no items to display", True)
       Return False
     End If
+    Dim CurWorkspace As InsightWorkspaceDataViewModel = Nothing
     Try
       Dim WsName As String = Rep.ReportDefinitionName & " - Collection"
       Dim suffixCount As Integer = 0
@@ -465,10 +468,11 @@ Public Class InsightViewModel
         Next
       Loop
 
-      Dim CurWorkspace = New InsightWorkspaceDataViewModel(Me)
+      CurWorkspace = New InsightWorkspaceDataViewModel(Me)
       ' The workspace joins the tab list before the report is attached and generated.
       Me.InsightWorkspaceViewModels.Add(CurWorkspace)
       Dim ReportVM = CurWorkspace.AddReport(Rep)
+      CurWorkspace.Title = WsName
       ' Only fields defined in the design receive run-time values; extra run-time fields are
       ' ignored.
       For Each locfield In ReportVM.Design.asReport.LocalFieldDefinitions.Keys
@@ -487,8 +491,8 @@ Public Class InsightViewModel
       Next
       CurWorkspace.Sort = ReportVM.Design.GetSortOrder
       Me.ProgressStage = "Analysing Data "
-      ' The stage text stays visible while generation is awaited and is cleared only after pages
-      ' are created.
+      ' The stage text stays visible while generation is awaited, and is cleared once pages are
+      ' created or when generation fails.
       If Await ReportVM.GenerateReportAsync(CurWorkspace.Datasource, CurWorkspace.Filter) Then
         Me.ProgressStage = "Creating Report "
         ReportVM.CreatePages(CurWorkspace.RecordCount)
@@ -499,9 +503,15 @@ Public Class InsightViewModel
         Me.RequestToolbarRefresh()
         Return True
       Else
+        Me.ProgressStage = ""
+        Me.InsightWorkspaceViewModels.Remove(CurWorkspace)
         Return False
       End If
     Catch ex As Exception
+      Me.ProgressStage = ""
+      If CurWorkspace IsNot Nothing Then
+        Me.InsightWorkspaceViewModels.Remove(CurWorkspace)
+      End If
       BaseViewModel.DisplayErrorMessage("Display Data", ex, True)
       Return False
     End Try
