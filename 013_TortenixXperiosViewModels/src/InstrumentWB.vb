@@ -999,7 +999,7 @@ Public Class InstrumentWB
                         End If
 
                         Dim item As New PupilModel With {.PupilID = en.PupilID, .Adult = en.Adult, .PupilNo = en.PupilNo, .SEND = en.SEND, .DOB = en.DOB,
-                    .DietaryNeeds = en.DietaryNeeds, .MedicalNotes = en.MedicalNotes}
+                    .DietaryNeeds = en.DietaryNeeds, .MedicalNotes = en.MedicalNotes, .FSM = en.FSM, .MatureStudent = en.Mature}
                         ' The contact was written just above, so the pupil save carries no contact
                         ' model of its own.
                         DirectCast(item, ContactBaseModel).ContactModel = Nothing
@@ -1054,9 +1054,9 @@ Public Class InstrumentWB
                 ' Invoices use the same batching of 100 as resource types, including a possibly
                 ' empty last batch.
                 Dim ss = CreateSubLists(Invoices, 100)
+                ProgressAction.Invoke(Invoices.Count, 0, "Invoices")
                 For Each ItemList In ss
                     Dim sList As New List(Of DLInvoiceModel)
-                    ProgressAction.Invoke(Invoices.Count, 0, "Invoices")
                     For Each en As ImportInvoice In ItemList
                         ProgressAction.Invoke(0, -1, "")
                         Dim item As New DLInvoiceModel With {.TransID = en.TransID, .TransDate = en.TransDate, .Debtor = en.Debtor, .Status = en.Status, .InvoiceHeading = en.InvoiceHeading,
