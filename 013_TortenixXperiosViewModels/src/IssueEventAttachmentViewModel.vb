@@ -1562,9 +1562,10 @@ Partial Public Class IssueEventAttachmentViewModel
 
             Select Case MediaType
 
-                ' Only these two media types start a URL load. The match uses the file's string
+                ' Only these media types start a URL load. The match uses the file's string
                 ' comparison setting, so any other spelling of a type falls through to Case Else.
                 Case "image/JPEG",
+                     "image/jpeg",
                      "image/png"
 
                     ' Each read while the cached URL is still empty starts another background
