@@ -968,7 +968,8 @@ Partial Public Class IssueEventViewModel
             If value = False Then
                 Me.RaisedByZendevioID = Nothing
             Else
-                Me.RaisedByZendevioID = Nothing
+                ' Ticking keeps the stored ID; only an empty box stays empty.
+                If Not Me.RaisedByZendevioID.HasValue Then Me.RaisedByZendevioID = Nothing
             End If
 
             RaisePropertyChanged(NameOf(RaisedByZendevioID_IsChecked))
@@ -3664,8 +3665,8 @@ Partial Public Class IssueEventViewModel
 
     ''' <summary>
     ''' Dispatches the three event commands by exact, case-sensitive string match. Every path then
-    ''' passes the same parameter on to the base handler, except a failed ticket save during a
-    ''' release, which returns early.
+    ''' passes the same parameter on to the base handler, except a failed event or ticket save
+    ''' during a release, which returns early.
     ''' </summary>
     Public Overrides Async Function ProcessCommandAsync(ByVal Param As Object) As Task(Of CommandReplyContext)
 
@@ -3680,8 +3681,12 @@ Partial Public Class IssueEventViewModel
                 ' Before entering edit mode the full model is loaded. Every setter exits silently
                 ' while ItemModel is Nothing, so edits made on a row that exists only as a lookup
                 ' would be lost without this step.
-                Await Me.EnsureItemLoadedAsync()
-                Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode
+                Dim LoadReplyContext As ServerReplyContext = Await Me.EnsureItemLoadedAsync()
+                If LoadReplyContext.Success = False Then
+                    DisplayErrorMessage("Edit Issue Event", LoadReplyContext.ErrorContext)
+                Else
+                    Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode
+                End If
             End If
 
 
@@ -3725,6 +3730,7 @@ Partial Public Class IssueEventViewModel
 
             If ReplyContext.Success = False Then
                 DisplayErrorMessage("Save Issue Event", ReplyContext.ErrorContext)
+                Return New CommandReplyContext(False)
 
             Else
                 Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode
