@@ -547,9 +547,12 @@ Public Class IssueSeverityViewModel
                 Dim LKVM As LKIssueSeverityViewModel = Nothing
                 If LKIssueSeverityViewModelCollection IsNot Nothing Then
                     LKVM = LKIssueSeverityViewModelCollection.VMLK.Where(Function(x) x.ID = Me.IssueSeverity).FirstOrDefault()
-                    ' When the deleted record is not in the list, the method returns here and the
-                    ' sync copy is not deleted.
-                    If LKVM Is Nothing Then Return
+                    ' When the deleted record is not in the list, the sync copy is deleted and the
+                    ' method returns here.
+                    If LKVM Is Nothing Then
+                        Await IssueSeverityProxy.DeleteIssueSeverityToSyncAsync(True, Me.IssueSeverity)
+                        Return
+                    End If
                     Dim LKModel As LKIssueSeverityModel = LKVM.LKIssueSeverityModel
                     If LKIssueSeverityViewModelCollection IsNot Nothing AndAlso LKIssueSeverityViewModelCollection.VMLK IsNot Nothing Then
                         LKIssueSeverityViewModelCollection.VMLK.Remove(LKVM)
@@ -566,7 +569,7 @@ Public Class IssueSeverityViewModel
                 Await IssueSeverityProxy.DeleteIssueSeverityToSyncAsync(True, Me.IssueSeverity)
             End If
         Catch Ex As Exception
-
+            Throw
         End Try
 
     End Function
