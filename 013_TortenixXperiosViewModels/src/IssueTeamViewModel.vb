@@ -1035,7 +1035,7 @@ Public Class IssueTeamViewModel
                 LKIssueTeamViewModel = (From o In LKIssueTeamViewModelCollection.VMLK
                                         Where o IsNot Nothing AndAlso
                                     o.ID = Me.IssueTeam).FirstOrDefault()
-                Dim LKIssueTeamModel As LKIssueTeamModel = LKIssueTeamViewModel.LKIssueTeamModel
+                Dim LKIssueTeamModel As LKIssueTeamModel = If(LKIssueTeamViewModel Is Nothing, Nothing, LKIssueTeamViewModel.LKIssueTeamModel)
 
                 'remove the view model
                 LKIssueTeamViewModelCollection.VMLK.Remove(LKIssueTeamViewModel)
