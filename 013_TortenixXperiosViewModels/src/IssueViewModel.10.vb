@@ -28,6 +28,10 @@ Partial Public Class IssueViewModel
         ' issue's events and moves to the first one.
         Dim SCR = Await IssueEventViewModelCollection.GetLookupByIssueIDAsync(IssueID, True)
         IssueEventViewModelCollection.RefreshCollectionList(SetCurrentRecordEnum.SetToFirstRecord)
+        If SCR.Success = False Then
+            BaseViewModel.DisplayErrorMessage("LoadIssueEvents", SCR.ErrorContext)
+            Return
+        End If
 
         If ParentCollection.OperationMode = AssistanceOperationModeEnum.AssistanceManager Then
             CalculateSentiment()
