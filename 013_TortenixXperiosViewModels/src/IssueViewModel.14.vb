@@ -25,27 +25,28 @@ Partial Public Class IssueViewModel
                     ' Set before the lookup so reads during loading return "" without starting
                     ' another.
                     m_AllocatedToContactID = AllocatedToContactID
+                    Dim tRequestedID = m_AllocatedToContactID
                     Task.Run(
                     Async Function()
                         Using tContactProxy As New ContactProxy
                             ' Manager mode uses the contact lookup; other modes read the full
                             ' contact from the master database.
                             If ParentCollection.OperationMode = TortenixEnums.AssistanceOperationModeEnum.AssistanceManager Then
-                                Dim tObjectModelReply As ServerLKModelReplyContext(Of LKContactModel) = Await tContactProxy.ContactLookupItemAsync(AllocatedToContactID.Value)
+                                Dim tObjectModelReply As ServerLKModelReplyContext(Of LKContactModel) = Await tContactProxy.ContactLookupItemAsync(tRequestedID.Value)
                                 If tObjectModelReply.Success = False Then
                                     DisplayErrorMessage("Lookup Contact", tObjectModelReply.ErrorContext, True, Nothing)
                                 Else
-                                    If tObjectModelReply.Model IsNot Nothing Then
+                                    If tObjectModelReply.Model IsNot Nothing AndAlso m_AllocatedToContactID = tRequestedID Then
                                         m_AllocatedToContactID_Name = StringExtensions.CombineWithSpace(tObjectModelReply.Model.FirstName, tObjectModelReply.Model.LastName)
                                     End If
                                 End If
                             Else
                                 tContactProxy.UseMasterDatabase = True
-                                Dim tObjectModelReply As ServerModelReplyContext(Of ContactModel) = Await tContactProxy.GetContactModelAsync(AllocatedToContactID.Value)
+                                Dim tObjectModelReply As ServerModelReplyContext(Of ContactModel) = Await tContactProxy.GetContactModelAsync(tRequestedID.Value)
                                 If tObjectModelReply.Success = False Then
                                     DisplayErrorMessage("Get Contact", tObjectModelReply.ErrorContext, True, Nothing)
                                 Else
-                                    If tObjectModelReply.Model IsNot Nothing Then
+                                    If tObjectModelReply.Model IsNot Nothing AndAlso m_AllocatedToContactID = tRequestedID Then
                                         m_AllocatedToContactID_Name = StringExtensions.CombineWithSpace(tObjectModelReply.Model.FirstName, tObjectModelReply.Model.LastName)
                                     End If
                                 End If
