@@ -501,7 +501,7 @@ Partial Public Class IssueViewModel
 						Case 32768
 							Return "XperiosCustomer"
 						Case 4
-							Return "Crediror"
+							Return "Creditor"
 						Case 512
 							Return "Pupil"
 						Case 64
