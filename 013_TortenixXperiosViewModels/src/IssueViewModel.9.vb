@@ -423,7 +423,7 @@ Partial Public Class IssueViewModel
 
         ' Math.Round uses banker's rounding by default. For example, readings of 50 and 51 sum to
         ' 101, and 101 / 2 = 50.5, which rounds to 50 rather than 51.
-        Dim tmpAv As Double = Math.Round(tmpSentiment / count)
+        Dim tmpAv As Double = If(count > 0, Math.Round(tmpSentiment / count), 0)
 
         ' A zero average is raised to 1, the bottom of the 1 to 100 scale described in
         ' Sentiment_ToolTip.
