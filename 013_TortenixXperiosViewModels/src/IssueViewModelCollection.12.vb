@@ -127,7 +127,7 @@ Partial Public Class IssueViewModelCollection
                 Return New CommandReplyContext(True)
 
             Case "Documentation"
-                Dim Link = "http:\\help.example"
+                Dim Link = "http://help.example"
                 ' UseShellExecute must be True on .NET 8 so the link opens in the default handler.
                 ' Without it, Process.Start tries to run the target as an executable.
                 System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo(Link) With {.UseShellExecute = True})
