@@ -150,11 +150,11 @@ Partial Public Class IssueViewModelCollection
                 UserByCategoryList.Add(ClassificationName, ucbcount)
             End If
             Dim userbycategorycount = (From m In CType(ucbcount.Source, ObservableCollection(Of UserByClassification)) Where m.Label = personname).FirstOrDefault
-            userbycategorycount.Value += 1
+            If userbycategorycount IsNot Nothing Then userbycategorycount.Value += 1
 
             ' Only issues with status "C" count as resolved, and only their ratings go into the
             ' averages.
-            If item.IssueStatus = "C" Then
+            If item.IssueStatus = "C" AndAlso personname IsNot Nothing Then
                 If AveCntDict.ContainsKey(personname) Then
                     ' Copy, update and store back, so the change reaches the dictionary even if
                     ' AveCntStruct is a value type.
