@@ -59,8 +59,8 @@ Partial Public Class IssueViewModelCollection
                 'Ignore Oledata for now
                 Dim MimeType As String = ""
                 Dim BlobName As String = ""
-                ' Only images, text formats and file lists upload anything. Any other type still
-                ' reaches the record below with an empty MimeType and BlobName.
+                ' Only images, text formats and file lists upload anything. Any other type is
+                ' skipped and gets no record.
                 Select Case replacementItem.ClipboardObjectType
                     Case ClipboardContent.ClipboardObjectTypeEnum.Image
                         MimeType = "image/JPEG"
@@ -98,24 +98,36 @@ Partial Public Class IssueViewModelCollection
                             BaseViewModel.DisplayErrorMessage("Save Issue", saveResponse.ErrorContext, True, Nothing)
                             Exit For
                         End If
+                    Case ClipboardContent.ClipboardObjectTypeEnum.FileList
+                        ' Handled below, one record per file.
+                    Case Else
+                        Continue For
                 End Select
 
                 'objects may have multiple files
                 If replacementItem.ClipboardObjectType = ClipboardContent.ClipboardObjectTypeEnum.FileList Then
-                    ' Every file in the list is saved under the same attachment ID. The single
-                    ' record below takes the name and media type of the last file.
+                    ' Each file in the list is saved under its own attachment ID and gets its
+                    ' own record.
                     For Each file In replacementItem.FileList
+                        Dim fileAttachmentID As Guid = Guid.NewGuid
                         BlobName = file
                         MimeType = MimeTypeMap.GetExtensionMimeType(IO.Path.GetExtension(file))
-                        Dim saveResponse = Await proxy.SaveFileToBlobAsync(AzureStoreAccountEnum.Document, file, CustomerNo, "IssueAttachments", newAttachmentID.ToString, BlobCreateOptionEnum.FailIfExists)
+                        Dim saveResponse = Await proxy.SaveFileToBlobAsync(AzureStoreAccountEnum.Document, file, CustomerNo, "IssueAttachments", fileAttachmentID.ToString, BlobCreateOptionEnum.FailIfExists)
                         If saveResponse.Success = False Then
                             'Error Message
                             BaseViewModel.DisplayErrorMessage("Save Issue", saveResponse.ErrorContext, True, Nothing)
-                            ' This leaves only the file-list loop, so the record below is still
-                            ' created for this item.
+                            ' This leaves only the file-list loop; files saved before it keep
+                            ' their records.
                             Exit For
                         End If
+                        Dim fileAttachmentModel As New IssueEventAttachmentModel
+                        fileAttachmentModel.AttachmentID = fileAttachmentID
+                        fileAttachmentModel.AttachmentName = BlobName
+                        fileAttachmentModel.IssueEventID = IssueEventViewModel.ItemModel.IssueEventID
+                        fileAttachmentModel.MediaType = MimeType
+                        Dim fileAttachmentVM As New IssueEventAttachmentViewModel(IssueEventViewModel.IssueEventAttachmentViewModelCollection, True, fileAttachmentModel, Nothing, False)
                     Next
+                    Continue For
                 End If
 
                 Dim newAttachmentModel As New IssueEventAttachmentModel
