@@ -569,10 +569,11 @@ Partial Public Class IssueViewModelCollection
                     Case SelectedOptionEnum.IssueDetail
                         ' The detail refresh runs only when SelectedIssueID matches an issue
                         ' currently in VmList.
-                        If SelectedIssueViewModel IsNot Nothing Then
+                        Dim issueToOpen As IssueViewModel = SelectedIssueViewModel
+                        If issueToOpen IsNot Nothing Then
                             Task.Run(
                                 Async Function()
-                                    Await IssueDetailRefresh(SelectedIssueViewModel.IssueID)
+                                    Await IssueDetailRefresh(issueToOpen.IssueID)
                                 End Function
                                             )
                         End If
