@@ -828,6 +828,7 @@ Partial Public Class IssueViewModelCollection
             If ChangePropertyValue(Of Integer)(m_NoOfIssuesResolved, value) Then
                 RaisePropertyChanged("NoOfFeatureRequests")
                 RaisePropertyChanged("NoOfFeatureRequestsDsc")
+                RaisePropertyChanged("ShowNoOfFeatureRequestsFact")
             End If
         End Set
     End Property
