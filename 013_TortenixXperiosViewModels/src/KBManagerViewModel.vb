@@ -151,6 +151,7 @@ Public Class KBManagerViewModel
             If ChangePropertyValue(m_Teacher_Checked, value) Then
                 RaisePropertyChanged("Teacher_Checked")
                 RaisePropertyChanged("VmFilteredList")
+                RaisePropertyChanged("TabTest_Visible")
             End If
         End Set
     End Property
@@ -163,6 +164,7 @@ Public Class KBManagerViewModel
             If ChangePropertyValue(m_Booker_Checked, value) Then
                 RaisePropertyChanged("Booker_Checked")
                 RaisePropertyChanged("VmFilteredList")
+                RaisePropertyChanged("TabTest_Visible")
             End If
         End Set
     End Property
@@ -176,6 +178,7 @@ Public Class KBManagerViewModel
             If ChangePropertyValue(m_Pupil_Checked, value) Then
                 RaisePropertyChanged("Pupil_Checked")
                 RaisePropertyChanged("VmFilteredList")
+                RaisePropertyChanged("TabTest_Visible")
             End If
         End Set
     End Property
@@ -188,6 +191,7 @@ Public Class KBManagerViewModel
             If ChangePropertyValue(m_School_Checked, value) Then
                 RaisePropertyChanged("School_Checked")
                 RaisePropertyChanged("VmFilteredList")
+                RaisePropertyChanged("TabTest_Visible")
             End If
         End Set
     End Property
@@ -200,6 +204,7 @@ Public Class KBManagerViewModel
             If ChangePropertyValue(m_User_Checked, value) Then
                 RaisePropertyChanged("User_Checked")
                 RaisePropertyChanged("VmFilteredList")
+                RaisePropertyChanged("TabTest_Visible")
             End If
         End Set
     End Property
@@ -654,6 +659,7 @@ Public Class KBManagerViewModel
 
                 ' The pair is only marked, not removed, so SaveDataAsync can still send its delete
                 ' operation.
+                If CurrentListViewModel Is Nothing Then Return New CommandReplyContext(True)
                 CurrentListViewModel.MarkAsDeleted()
 
                 RaisePropertyChanged("VmFilteredList")
@@ -727,10 +733,11 @@ Public Class KBManagerViewModel
                     Dim SaveReply As ServerReplyContext = Await objProxy.UpdateKBAsync(lstUpdateModel)
                     If SaveReply.Success Then
                         ' Only added and modified pairs are reset to Persistent. Deleted pairs
-                        ' keep their state and stay hidden by VmFilteredList.
+                        ' have been sent, so they are removed from VmList.
                         For Each objVM In VmList.Where(Function(x) x.ObjectState = DataEnums.ObjectStateEnum.Added OrElse x.ObjectState = DataEnums.ObjectStateEnum.Modified)
                             objVM.ObjectState = DataEnums.ObjectStateEnum.Persistent
                         Next
+                        VmList.RemoveAll(Function(x) x.ObjectState = DataEnums.ObjectStateEnum.Deleted)
                         ' Modified is cleared only on success, so SaveQnA stays visible after a
                         ' failed save.
                         Modified = False
@@ -761,6 +768,8 @@ Public Class KBManagerViewModel
         End Using
 
         If Not ResponseModel.Success Then
+            TestAnswersList = Nothing
+            DisplayErrorMessage(XperiosLanguage.GetLanguageString("Error", "Error"), ResponseModel.ErrorContext.Message, True)
             Return New CommandReplyContext(False) With {.ErrorContext = ResponseModel.ErrorContext}
         End If
 
@@ -867,6 +876,7 @@ Public Class KBManagerViewModel
             ' VmFilteredList.
             SearchFilter = SearchText.ToLower
             RaisePropertyChanged("VmFilteredList")
+            RaisePropertyChanged("TabTest_Visible")
         End If
 
     End Function
