@@ -22,7 +22,7 @@ Public Class LKActivityGroupViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         ' Only the first loaded item with this ID is refreshed.
         Dim vm = VMLK.Where(Function(l) l.ID = ID).FirstOrDefault
-        vm.LookupChanged("")
+        If vm IsNot Nothing Then vm.LookupChanged("")
     End Sub
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
         Dim ModelCon = Await (New ActivityGroupProxy).ActivityGroupLookupAsync(Predicate)
