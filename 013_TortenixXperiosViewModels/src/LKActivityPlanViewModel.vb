@@ -880,7 +880,7 @@ Public Class LKActivityPlanViewModel
     Public ReadOnly Property DebtorIndividual As Boolean Implements ILKActivityPlanViewModel.DebtorIndividual
         Get
             If Not Bootstrapper.IsDesignMode AndAlso LKActivityPlanModel IsNot Nothing Then
-                Return LKActivityPlanModel.DebtorIndividual.Value
+                Return LKActivityPlanModel.DebtorIndividual.GetValueOrDefault()
             Else
                 Return False
             End If
