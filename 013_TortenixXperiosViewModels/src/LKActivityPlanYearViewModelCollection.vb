@@ -16,6 +16,7 @@ Public Class LKActivityPlanYearViewModelCollection
                     If GettingData Then Return Nothing
 
                     'AT THIS POINT WE SHOULD BE GETTING THE DATA
+                    GettingData = True
                     Task.Run(
                         Async Function()
                             'NOW LET'S SEE WHAT WE HAVE TO LOAD, IF ANYTHING
@@ -33,9 +34,9 @@ Public Class LKActivityPlanYearViewModelCollection
                                     'AND THE LOAD EVERYTHING...
                                     Await LoadLookupItemsAsync($"ActivityPlan like '{LKFilter.Replace("'", "''")}%'")
                                 End If
-
-                                GettingData = False
                             End If
+
+                            GettingData = False
                         End Function)
 
                     ' The list stays Nothing until the load finishes. The load assigns VMLK
@@ -43,7 +44,7 @@ Public Class LKActivityPlanYearViewModelCollection
                     Return Nothing
                 End If
 
-                Dim filteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim filteredList As IEnumerable(Of LKActivityPlanYearViewModel) = GetFilteredLKList()
 
                 If filteredList IsNot Nothing Then
                     Return filteredList
@@ -88,7 +89,7 @@ Public Class LKActivityPlanYearViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         'This will actually fix the UI issue
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault()?.LookupChanged("")
+        VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
