@@ -18,10 +18,10 @@ Public Class LKActivityRateChargeViewModelCollection
 
         Get
             ' A 36-character filter with a dash at position 8 has the shape of a GUID string,
-            ' so it is matched exactly against each record ID instead of being run as a text
+            ' so it is matched, ignoring case, against each record ID instead of being run as a text
             ' filter.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return From x In VMLK Where (x.LKActivityRateChargeModel.ID.ToString = LKFilter)
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+                Return From x In VMLK Where String.Equals(x.LKActivityRateChargeModel.ID.ToString, LKFilter, StringComparison.OrdinalIgnoreCase)
             End If
 
             Try
