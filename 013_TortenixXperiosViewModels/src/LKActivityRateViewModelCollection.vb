@@ -16,7 +16,7 @@ Public Class LKActivityRateViewModelCollection
             ' A 36-character filter with a dash at index 8 has the shape of a GUID string and
             ' matches one rate by ID. This happens before the archive filter and the size cap.
             ' Guid.ToString gives lower-case text, so an upper-case GUID typed in finds nothing.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 Return VMLK.Where(Function(x) x.ID.ToString() = LKFilter)
             End If
             Try
@@ -36,9 +36,9 @@ Public Class LKActivityRateViewModelCollection
 
                 Else
                     If IncludeArchive Then
-                        Return VMLK.Where(Function(x) x.ActivityRateDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(LookupTakeNo)
+                        Return VMLK.Where(Function(x) x.ActivityRateDsc.ToLower.StartsWith(LKFilter.ToLower) OrElse x.AccountCode.ToLower.StartsWith(LKFilter.ToLower)).Take(LookupTakeNo)
                     Else
-                        ' Without archived rates, the filter text may match either the description
+                        ' With or without archived rates, the filter text may match either the description
                         ' or the account code, ignoring case.
                         Return VMLK.Where(Function(x) (x.ActivityRateDsc.ToLower.StartsWith(LKFilter.ToLower) OrElse x.AccountCode.ToLower.StartsWith(LKFilter.ToLower)) AndAlso x.Archive = False).Take(LookupTakeNo)
                     End If
@@ -116,7 +116,7 @@ Public Class LKActivityRateViewModelCollection
         Set(ByVal Value As Boolean)
             If ChangePropertyValue(Me.m_IncludeDirectTuitionCharge, Value) Then
                 Me.RaisePropertyChanged("IncludeDirectTuitionCharge")
-                Me.RaisePropertyChanged("vmFilteredLK")
+                Me.RaisePropertyChanged("VMFilteredLK")
             End If
         End Set
     End Property
@@ -128,7 +128,7 @@ Public Class LKActivityRateViewModelCollection
         Set(ByVal Value As Boolean)
             If ChangePropertyValue(Me.m_IncludeGroupMembershipCharge, Value) Then
                 Me.RaisePropertyChanged("IncludeGroupMembershipCharge")
-                Me.RaisePropertyChanged("vmFilteredLK")
+                Me.RaisePropertyChanged("VMFilteredLK")
             End If
         End Set
     End Property
@@ -140,7 +140,7 @@ Public Class LKActivityRateViewModelCollection
         Set(ByVal Value As Boolean)
             If ChangePropertyValue(Me.m_IncludeHireCharge, Value) Then
                 Me.RaisePropertyChanged("IncludeHireCharge")
-                Me.RaisePropertyChanged("vmFilteredLK")
+                Me.RaisePropertyChanged("VMFilteredLK")
             End If
         End Set
     End Property
@@ -152,7 +152,7 @@ Public Class LKActivityRateViewModelCollection
         Set(ByVal Value As Boolean)
             If ChangePropertyValue(Me.m_IncludeIndirectTuitionCharge, Value) Then
                 Me.RaisePropertyChanged("IncludeIndirectTuitionCharge")
-                Me.RaisePropertyChanged("vmFilteredLK")
+                Me.RaisePropertyChanged("VMFilteredLK")
             End If
         End Set
     End Property
@@ -165,7 +165,7 @@ Public Class LKActivityRateViewModelCollection
         Me.m_IncludeHireCharge = False
         Me.m_IncludeIndirectTuitionCharge = False
 
-        Me.RaisePropertyChanged("vmFilteredLK")
+        Me.RaisePropertyChanged("VMFilteredLK")
         Me.RaisePropertyChanged("IncludeDirectTuitionCharge")
         Me.RaisePropertyChanged("IncludeGroupMembershipCharge")
         Me.RaisePropertyChanged("IncludeHireCharge")
