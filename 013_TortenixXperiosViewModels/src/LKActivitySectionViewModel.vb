@@ -38,10 +38,10 @@ Public Class LKActivitySectionViewModelCollection
     Public ReadOnly Property VMFilteredLK() As IEnumerable(Of LKActivitySectionViewModel)
         Get
             ' Text shaped like a GUID (36 characters with "-" at position 8) takes this
-            ' branch. It matches the description by prefix, not by substring, and it applies
+            ' branch. It matches the item ID, ignoring case, and it applies
             ' neither the archive filter nor the LookupTakeNo limit.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.ActivitySectionDsc.ToLower.StartsWith(LKFilter.ToLower))
+                Return VMLK.Where(Function(x) String.Equals(x.ID.ToString, LKFilter, StringComparison.OrdinalIgnoreCase))
             Else
                 Try
                     If VMLK Is Nothing Then Return Nothing
