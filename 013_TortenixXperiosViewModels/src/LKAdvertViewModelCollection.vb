@@ -71,7 +71,7 @@ Public Class LKAdvertViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault().LookupChanged("")
+        VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
