@@ -22,12 +22,12 @@ Public Class LKAssessmentViewModelCollection
     Public ReadOnly Property VMFilteredLK() As IEnumerable(Of LKAssessmentViewModel)
         Get
             ' A 36-character filter with a dash at index 8 is treated as a GUID. It is matched
-            ' by prefix against AssessmentCode with no archive check and no LookupTakeNo
+            ' against ID with no archive check and no LookupTakeNo
             ' limit.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then 'may be a guid
-                ' ToLower on both sides makes the prefix match case-insensitive. An empty
-                ' filter matches every code.
-                Return VMLK.Where(Function(x) x.AssessmentCode.ToLower.StartsWith(LKFilter.ToLower))
+                ' The comparison ignores case.
+                If VMLK Is Nothing Then Return Nothing
+                Return VMLK.Where(Function(x) x.ID.ToString.Equals(LKFilter, StringComparison.OrdinalIgnoreCase))
             Else
                 Try
                     If VMLK Is Nothing Then
@@ -86,12 +86,12 @@ Public Class LKAssessmentViewModelCollection
 
     Public Overrides Function GetFilteredLKList() As IEnumerable(Of LKBaseViewModel)
         If XperiosViewModel.IncludeArchive Then
-            ' Take runs before OrderBy, so the limit picks the first matches in VMLK order and
-            ' only those are sorted. For example, with LookupTakeNo 50 and 80 matches, the
-            ' first 50 loaded items are sorted by Position and then by AssessmentCode.
-            Return VMLK.Where(Function(x) x.AssessmentCode.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo).OrderBy(Function(x) x.Position).ThenBy(Function(x) x.AssessmentCode)
+            ' Take runs after OrderBy, so the limit picks the first matches in sort order.
+            ' For example, with LookupTakeNo 50 and 80 matches, all 80 are sorted by Position
+            ' and then by AssessmentCode, and the first 50 are kept.
+            Return VMLK.Where(Function(x) x.AssessmentCode.ToLower.StartsWith(LKFilter.ToLower)).OrderBy(Function(x) x.Position).ThenBy(Function(x) x.AssessmentCode).Take(XperiosViewModel.LookupTakeNo)
         Else
-            Return VMLK.Where(Function(x) Not x.Archive AndAlso x.AssessmentCode.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo).OrderBy(Function(x) x.Position).ThenBy(Function(x) x.AssessmentCode)
+            Return VMLK.Where(Function(x) Not x.Archive AndAlso x.AssessmentCode.ToLower.StartsWith(LKFilter.ToLower)).OrderBy(Function(x) x.Position).ThenBy(Function(x) x.AssessmentCode).Take(XperiosViewModel.LookupTakeNo)
         End If
     End Function
 
