@@ -73,7 +73,7 @@ Public Class LKAuditionApplicantViewModel
 			If Bootstrapper.IsDesignMode OrElse LKAuditionApplicantModel Is Nothing Then
 				Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 			Else
-				Return LKAuditionApplicantModel.Audition.Value
+				Return LKAuditionApplicantModel.Audition.GetValueOrDefault()
 			End If
 		End Get
 	End Property
