@@ -14,6 +14,7 @@ Public Class LKAuditionApplicantViewModelCollection
                     ' The load runs in the background and this read returns Nothing.
                     ' LoadLookupItemsAsync raises VMFilteredLK afterwards, so bindings read it
                     ' again.
+                    GettingData = True
                     Task.Run(Async Function()
                                  ' A 36-character filter with "-" at index 8 is read as a GUID
                                  ' in 8-4-4-4-12 form and matched exactly on the lower-cased
@@ -28,12 +29,12 @@ Public Class LKAuditionApplicantViewModelCollection
                                      If Await LoadLargeTableLKRecordsAsync() = False AndAlso LKFilter.Length >= 3 Then
                                          Await LoadLookupItemsAsync("Audition like '" & LKFilter.Replace("'", "''") & "%'")
                                      End If
-                                     GettingData = False
                                  End If
+                                 GettingData = False
                              End Function)
                     Return Nothing
                 End If
-                Dim results As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim results As IEnumerable(Of LKAuditionApplicantViewModel) = GetFilteredLKList()
                 If results IsNot Nothing Then Return results
                 If XperiosViewModel.IncludeArchive = True Then
                     Return VMLK.Take(XperiosViewModel.LookupTakeNo)
