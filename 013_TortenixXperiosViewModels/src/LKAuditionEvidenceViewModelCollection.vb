@@ -20,6 +20,7 @@ Public Class LKAuditionEvidenceViewModelCollection
                     If GettingData Then
                         Return Nothing
                     Else
+                        Me.GettingData = True
                         Task.Run(Async Function()
                                      ' A 36-character filter with "-" at index 8 is taken as a
                                      ' GUID and matched exactly, lowercased, instead of by name.
@@ -27,6 +28,7 @@ Public Class LKAuditionEvidenceViewModelCollection
                                          ' Single quotes are doubled so the filter text cannot end
                                          ' the quoted literal in the predicate.
                                          Await Me.LoadLookupItemsAsync("AuditionEvidence = '" & Me.LKFilter.ToLower.Replace("'", "''") & "'")
+                                         Me.GettingData = False
                                          Exit Function
                                      End If
 
@@ -45,7 +47,7 @@ Public Class LKAuditionEvidenceViewModelCollection
 
                 ' A non-Nothing list from the base filter is returned as is, without the archive
                 ' and count limits below.
-                Dim vmCol As IEnumerable(Of LKContactViewModel) = Me.GetFilteredLKList
+                Dim vmCol As IEnumerable(Of LKAuditionEvidenceViewModel) = Me.GetFilteredLKList
 
                 If vmCol IsNot Nothing Then
                     Return vmCol
@@ -93,7 +95,7 @@ Public Class LKAuditionEvidenceViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault?.LookupChanged("")
 
     End Sub
 
