@@ -56,7 +56,7 @@ Public Class LKAuditionExamBoardViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(p) p.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK?.Where(Function(p) p.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
     Public Overrides Sub FilterChanged()
         VMLK = Nothing
