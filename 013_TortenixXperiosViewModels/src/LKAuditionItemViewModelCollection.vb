@@ -17,6 +17,7 @@ Public Class LKAuditionItemViewModelCollection
                         Return Nothing
                     Else
                         '  no data.  load some 
+                        GettingData = True
                         Task.Run(Async Function()
                                      ' A 36-character filter with a hyphen at index 8 is treated
                                      ' as a GUID string, so the item is loaded by exact
@@ -35,15 +36,15 @@ Public Class LKAuditionItemViewModelCollection
                                                  Await LoadLookupItemsAsync("AuditionItemDsc like '" & LKFilter.Replace("'", "''") & "%'")
                                              End If
                                          End If
-                                         GettingData = False
                                      End If
+                                     GettingData = False
                                  End Function) 'Fire and forget for now 
                         Return Nothing
                     End If
                 End If
 
 
-                Dim arrFiltered As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim arrFiltered As IEnumerable(Of LKAuditionItemViewModel) = GetFilteredLKList()
                 If Not arrFiltered Is Nothing Then
                     Return arrFiltered
                 Else
@@ -84,8 +85,9 @@ Public Class LKAuditionItemViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         'Reload critical values 
+        If VMLK Is Nothing Then Return
         Dim vmItem As LKAuditionItemViewModel = VMLK.Where(Function(item) item.LKAuditionItemModel.ID = ID).FirstOrDefault
-        vmItem.LookupChanged("")
+        If vmItem IsNot Nothing Then vmItem.LookupChanged("")
 
     End Sub
 
