@@ -56,7 +56,9 @@ Public Class LKAuditionSubjectViewModelCollection
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim Item As LKAuditionSubjectViewModel = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault()
-        Item.LookupChanged("")
+        If Item IsNot Nothing Then
+            Item.LookupChanged("")
+        End If
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
