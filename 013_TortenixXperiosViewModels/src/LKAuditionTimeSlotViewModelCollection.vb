@@ -16,6 +16,7 @@ Public Class LKAuditionTimeSlotViewModelCollection : Inherits LKBaseViewModelCol
                         ' Loading runs in the background and this read returns Nothing;
                         ' LoadLookupItemsAsync then assigns VMLK and raises VMFilteredLK so
                         ' bindings read again.
+                        GettingData = True
                         Task.Run(Async Function()
                                      ' A 36-character filter with a dash at index 8 is taken as a
                                      ' GUID string and loaded by exact ID, lowercased.
@@ -29,14 +30,14 @@ Public Class LKAuditionTimeSlotViewModelCollection : Inherits LKBaseViewModelCol
                                          If Not Await LoadLargeTableLKRecordsAsync() AndAlso LKFilter.Length >= 3 Then
                                              Await LoadLookupItemsAsync("Audition like '" & LKFilter.Replace("'", "''") & "%'")
                                          End If
-                                         GettingData = False
                                      End If
+                                     GettingData = False
                                  End Function)
                     End If
 
                     Return Nothing
                 Else
-                    Dim FilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim FilteredList As IEnumerable(Of LKAuditionTimeSlotViewModel) = GetFilteredLKList()
                     ' A list from GetFilteredLKList takes priority over the archive and count
                     ' rules below.
                     If FilteredList IsNot Nothing Then
@@ -104,11 +105,12 @@ Public Class LKAuditionTimeSlotViewModelCollection : Inherits LKBaseViewModelCol
             ' VMFilteredLK does not start another load.
             VMLK = New ObservableCollection(Of LKAuditionTimeSlotViewModel)
         Else
-            VMLK = New ObservableCollection(Of LKAuditionTimeSlotViewModel)
+            Dim NewList As New ObservableCollection(Of LKAuditionTimeSlotViewModel)
 
             For Each LK As LKAuditionTimeSlotModel In Reply.ModelList
-                VMLK.Add(New LKAuditionTimeSlotViewModel With {.LKAuditionTimeSlotModel = LK, .ParentCollection = Me})
+                NewList.Add(New LKAuditionTimeSlotViewModel With {.LKAuditionTimeSlotModel = LK, .ParentCollection = Me})
             Next
+            VMLK = NewList
         End If
 
         If AutoSelect AndAlso VMLK.Count > 0 Then
