@@ -94,7 +94,7 @@ Public Class LKBankHolidayViewModel
             If Bootstrapper.IsDesignMode OrElse LKBankHolidayModel Is Nothing Then
                 ' The placeholder date is not Date.MinValue, so HolidayDate_Visible still shows
                 ' the field in design mode when visibility is Notspecified.
-                Return CDate("01-Jan-2000")
+                Return New Date(2000, 1, 1)
             Else
                 Return LKBankHolidayModel.HolidayDate
             End If
