@@ -13,10 +13,12 @@ Public Class LKBankHolidayViewModelCollection
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKBankHolidayViewModel)
         Get
             ' A GUID string is 36 characters, 32 hex digits in 8-4-4-4-12 groups with the first
-            ' hyphen at index 8, so a filter in that shape selects by ID instead of by text.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            ' hyphen at index 8, so a filter in that shape that parses as a GUID selects by ID
+            ' instead of by text.
+            Dim FilterID As Guid
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, FilterID) Then
                 'The GUID SELECTED
-                Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
+                Return VMLK.Where(Function(x) x.ID = FilterID)
             Else
                 'The Filter is NOT a Guid so do string processing
                 Try
