@@ -236,7 +236,8 @@ Public MustInherit Class LKBaseViewModelCollection
                         ' Re-entrancy is not possible, cos Me._latestCurrentListViewModel is assigned atomically in the UI thread
                         ' Debounce by only processing the _latestCurrentListViewModel once, after 200ms.
                         ' The side effects of ProcessCurrentLKModelAsync should keep Me._latestCurrentListViewModel in sync.
-                        Me._debounceTask = Task.Run(Async Function()
+                        Dim previousTask As Task = Me._debounceTask
+                        Me._debounceTask = New Func(Of Task)(Async Function()
                                                         ' Debounce window: if the selection changes within
                                                         ' 200ms, only the last value is processed.
                                                         Await Task.Delay(200)
@@ -244,11 +245,15 @@ Public MustInherit Class LKBaseViewModelCollection
                                                         ' delay, so this task drops out and leaves the work
                                                         ' to the newer one.
                                                         If Me._latestCurrentListViewModel IsNot latestValue Then Exit Function
+                                                        ' Wait for the previous run to finish so runs
+                                                        ' do not overlap.
+                                                        Await Task.WhenAny(previousTask)
+                                                        If Me._latestCurrentListViewModel IsNot latestValue Then Exit Function
                                                         Me._latestCurrentListViewModel = value
-                                                        ' This runs on a thread-pool thread via Task.Run,
-                                                        ' not on the caller's context.
+                                                        ' This runs on the caller's (UI) context, not
+                                                        ' on a thread-pool thread.
                                                         Await Me.ProcessCurrentLKModelAsync(value)
-                                                    End Function)
+                                                    End Function).Invoke()
                     End SyncLock
                 End If
             End If
