@@ -12,7 +12,8 @@ Public Class LKBookerViewModelCollection
 
                 If VMLK Is Nothing Then
                     If Me.GettingData = True Then Return Nothing
-                    Task.Run(AddressOf GetLKDataAsync)
+                    Me.GettingData = True
+                    Task.Run(AddressOf GetLKDataAsync).ContinueWith(Sub(t) Me.GettingData = False)
                     Return Nothing
                 Else
                     Dim res As IEnumerable(Of LKBookerViewModel) = Me.GetFilteredLKList()
@@ -55,8 +56,9 @@ Public Class LKBookerViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If VMLK Is Nothing Then Return
         Dim vmFirst = (From z In VMLK Where z.ID = ID).FirstOrDefault
-        vmFirst.LookupChanged("")
+        If vmFirst IsNot Nothing Then vmFirst.LookupChanged("")
     End Sub
     Public Overrides Sub FilterChanged()
         Me.VMLK = Nothing
