@@ -12,11 +12,11 @@ Public Class LKBursaryViewModelCollection
 
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKBursaryViewModel)
         Get
-            ' A filter shaped like a Guid (36 characters, dash at position 8) is still matched as
-            ' a description prefix, but this branch skips the archive rule and the LookupTakeNo
+            ' A filter shaped like a Guid (36 characters, dash at position 8) is matched against
+            ' the item ID, but this branch skips the archive rule and the LookupTakeNo
             ' cap.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.BursaryDsc.ToLower.StartsWith(LKFilter.ToLower))
+            If Not VMLK Is Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+                Return VMLK.Where(Function(x) String.Equals(x.ID.ToString(), LKFilter, StringComparison.OrdinalIgnoreCase))
             End If
 
             Try
