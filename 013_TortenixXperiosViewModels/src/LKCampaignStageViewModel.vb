@@ -35,7 +35,7 @@ Public Class LKCampaignStageViewModelCollection
                         ' example, a filter of "pro" matches "Proposal".
                         Return Me.VMLK.Where(Function(x) x.CampaignStageDsc.ToLower().StartsWith(Me.LKFilter.ToLower())).Take(XperiosViewModel.LookupTakeNo)
                     Else
-                        Return Me.VMLK.Where(Function(x) x.Archive = False).Take(XperiosViewModel.LookupTakeNo)
+                        Return Me.VMLK.Where(Function(x) x.Archive = False AndAlso x.CampaignStageDsc.ToLower().StartsWith(Me.LKFilter.ToLower())).Take(XperiosViewModel.LookupTakeNo)
                     End If
                 End If
             Catch ex As Exception
