@@ -40,9 +40,10 @@ Public Class LKCampaignViewModelCollection
 	End Sub
 
 	Public Overrides Sub RefreshModifiedItem(ID As Guid)
+		If Me.VMLK Is Nothing Then Return
 		Dim lkvm = (From itm In Me.VMLK
 				   Where itm.ID = ID).FirstOrDefault
-		lkvm.LookupChanged("")
+		If lkvm IsNot Nothing Then lkvm.LookupChanged("")
 	End Sub
 
 	Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
@@ -111,7 +112,7 @@ Public Class LKCampaignViewModelCollection
 					End If
 				Else
 					If XperiosViewModel.IncludeArchive Then
-						Return Me.VMLK.Where(Function(x) x.Archive = False).Take(XperiosViewModel.LookupTakeNo)
+						Return Me.VMLK.Take(XperiosViewModel.LookupTakeNo)
 					Else
 						Return Me.VMLK.Where(Function(x) x.Archive = False).Take(XperiosViewModel.LookupTakeNo)
 					End If
