@@ -14,6 +14,8 @@ Public Class LKCentreViewModelCollection
 
 
 
+			If Me.VMLK Is Nothing Then Return Nothing
+
 			' A 36-character filter is matched exactly as a Guid string against ID, skipping
 			' the archive filter and the LookupTakeNo cap.
 			If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
