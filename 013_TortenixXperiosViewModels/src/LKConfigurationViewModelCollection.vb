@@ -10,6 +10,7 @@ Public Class LKConfigurationViewModelCollection
       ' A 36-character filter with a hyphen at index 8 has the layout of a hyphenated GUID. This
       ' branch skips both the archive test and the LookupTakeNo limit.
       If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+        If VMLK Is Nothing Then Return Nothing
         Return VMLK.Where(Function(x) x.BusinessName.ToLower.StartsWith(LKFilter.ToLower()))
       Else
         Try
