@@ -8,11 +8,12 @@ Public Class LKConsultationEventBookingViewModelCollection
     ''' </summary>
     Public ReadOnly Property VMFilteredLK() As IEnumerable(Of LKConsultationEventBookingViewModel)
         Get
-            ' A 36-character filter with a hyphen at index 8 is taken as a pasted ID and matched
-            ' exactly by ID instead of by text.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            ' A 36-character filter with a hyphen at index 8 that parses as an ID is taken as a
+            ' pasted ID and matched exactly by ID instead of by text.
+            Dim filterID As Guid
+            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, filterID) Then
                 'This is likely a GUID
-                Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
+                Return VMLK.Where(Function(x) x.ID = filterID)
             Else
                 Try
                     If VMLK Is Nothing Then Return Nothing
@@ -55,7 +56,7 @@ Public Class LKConsultationEventBookingViewModelCollection
 
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged()
+        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault()?.LookupChanged()
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
