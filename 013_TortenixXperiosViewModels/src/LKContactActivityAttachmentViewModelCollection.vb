@@ -22,6 +22,7 @@ Public Class LKContactActivityAttachmentViewModelCollection
                         Return Nothing
                     End If
 
+                    GettingData = True
                     Task.Run(Async Function()
                                  ' A 36-character filter with a dash at index 8 is treated as
                                  ' a GUID and matched on the identifier in lower case. Single
@@ -35,15 +36,15 @@ Public Class LKContactActivityAttachmentViewModelCollection
                                      If Not Await LoadLargeTableLKRecordsAsync() AndAlso LKFilter.Length >= 3 Then
                                          Await LoadLookupItemsAsync("AttachmentName like '" & LKFilter.Replace("'", "''") & "%'")
                                      End If
-                                     GettingData = False
                                  End If
+                                 GettingData = False
                              End Function)
 
                     ' Loading runs in the background, so this read returns Nothing. The list
                     ' appears once VMFilteredLK is raised after the load.
                     Return Nothing
                 Else
-                    Dim Local As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim Local As IEnumerable(Of LKContactActivityAttachmentViewModel) = GetFilteredLKList()
                     If Local IsNot Nothing Then
                         Return Local
                     End If
@@ -104,7 +105,7 @@ Public Class LKContactActivityAttachmentViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
-        VMLK.Where(Function(x) x.LKContactActivityAttachmentModel.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK?.Where(Function(x) x.LKContactActivityAttachmentModel.ID = ID).FirstOrDefault()?.LookupChanged("")
 
     End Sub
 
