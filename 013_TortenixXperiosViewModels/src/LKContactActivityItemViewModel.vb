@@ -677,7 +677,7 @@ Public Class LKContactActivityItemViewModel
     End Property
     Public ReadOnly Property IsSecureMessageSent As Boolean
         Get
-            If LKContactActivityViewModel.ContactActivityType = 11 OrElse 1 = 1 Then
+            If LKContactActivityViewModel.ContactActivityType = 11 Then
                 Return True
             Else
                 Return False
@@ -700,13 +700,13 @@ Public Class LKContactActivityItemViewModel
     ''' </summary>
     Public ReadOnly Property ABBRVName As String
         Get
-            ' ContactName must not be Nothing, or Contains throws. Substring throws
-            ' ArgumentOutOfRangeException when a name without a space has fewer than two
-            ' characters, or when the first space is the last character.
-            If ContactName.Contains(" ") Then
+            ' ContactName must not be Nothing, or Contains throws. A name whose first space is the
+            ' last character is treated as a name without a space, and a name shorter than two
+            ' characters gives only the characters it has.
+            If ContactName.Contains(" ") AndAlso ContactName.IndexOf(" ") < ContactName.Length - 1 Then
                 Return (ContactName.Substring(0, 1) & ContactName.Substring(ContactName.IndexOf(" ") + 1, 1)).ToUpper
             Else
-                Return ContactName.Substring(0, 2).ToUpper
+                Return ContactName.Substring(0, Math.Min(2, ContactName.Length)).ToUpper
             End If
         End Get
     End Property
