@@ -38,7 +38,7 @@ Public Class LKContactAssociationViewModelCollection
                                                     End Function)
                     Return Nothing
                 End If
-                Dim theList As System.Collections.Generic.IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim theList As System.Collections.Generic.IEnumerable(Of LKContactAssociationViewModel) = GetFilteredLKList()
                 If theList IsNot Nothing Then Return theList
                 'If We are including archive, return all records up to the lookup tabke no
                 If Tortenix.Xperios.ViewModels.XperiosViewModel.IncludeArchive Then Return VMLK.Take(Tortenix.Xperios.ViewModels.XperiosViewModel.LookupTakeNo)
