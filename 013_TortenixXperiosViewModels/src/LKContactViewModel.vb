@@ -1044,7 +1044,7 @@ Public Class LKContactViewModel
                     Case 32
                         Return "Teacher"
                     Case 32768
-                        Return "XperiosTeacher"
+                        Return "XperiosCustomer"
                     Case 4
                         Return "Crediror"
                     Case 512
@@ -2405,10 +2405,10 @@ Public Class LKContactViewModel
             End If
         End Get
         Set(value As String)
-            ' Writes directly into the Email of the loaded ZendevioContactModel, so that model
-            ' must already be loaded when this setter runs. The two events are raised only when
+            ' Writes directly into the Email of the loaded ZendevioContactModel. While that model
+            ' is not loaded, the value is not stored. The two events are raised only when
             ' ChangePropertyValue returns True.
-            If ChangePropertyValue(Of String)(ZendevioContactModel.Email, value, "") = True Then
+            If Not ZendevioContactModel Is Nothing AndAlso ChangePropertyValue(Of String)(ZendevioContactModel.Email, value, "") = True Then
                 RaisePropertyChanged("ZendevioSignIn")
                 RaisePropertyChanged("ZendevioSignIn_Visible")
             End If
