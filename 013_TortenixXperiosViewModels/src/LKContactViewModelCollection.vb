@@ -15,17 +15,21 @@ Public Class LKContactViewModelCollection
                     If GettingData Then
                         Return Nothing
                     End If
+                    GettingData = True
                     Task.Run(Async Function()
-                                 If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                                     Await LoadLookupItemsAsync("ContactID = '" & LKFilter.ToLower.Replace("'", "''") & "'")
-                                 Else
-                                     If Await LoadLargeTableLKRecordsAsync() = False Then
-                                         If LKFilter.Length >= 3 Then
-                                             Await LoadLookupItemsAsync("ContactName like '" & LKFilter.Replace("'", "''") & "%'")
+                                 Try
+                                     If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+                                         Await LoadLookupItemsAsync("ContactID = '" & LKFilter.ToLower.Replace("'", "''") & "'")
+                                     Else
+                                         If Await LoadLargeTableLKRecordsAsync() = False Then
+                                             If LKFilter.Length >= 3 Then
+                                                 Await LoadLookupItemsAsync("ContactName like '" & LKFilter.Replace("'", "''") & "%'")
+                                             End If
                                          End If
                                      End If
+                                 Finally
                                      GettingData = False
-                                 End If
+                                 End Try
                              End Function)
                     Return Nothing
                 End If
@@ -692,7 +696,7 @@ Public Class LKContactViewModelCollection
             ElseIf Name.Length >= 3 Then
                 Pred2 += "((Individual = 0 and (ContactName like '%" & Name & "%' and ContactName Not like '" & Name.ToLower & "%'))"
                 If CoreFunctions.ValidPostCode(Name, "GB") Then
-                    Filter2 &= " or PostCode like '" & Name & "%'"
+                    Filter2 = Filter2.Insert(Filter2.Length - 1, " or PostCode like '" & Name & "%'")
                 End If
                 Pred2 &= ")"
             End If
@@ -787,6 +791,7 @@ Public Class LKContactViewModelCollection
     End Function
 
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
+        If VMLK Is Nothing Then Return
         If Index = -1 Then
             Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) 1 = 1).FirstOrDefault)
         Else
