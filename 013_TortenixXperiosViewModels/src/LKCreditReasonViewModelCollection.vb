@@ -36,7 +36,7 @@ Public Class LKCreditReasonViewModelCollection : Inherits LKBaseViewModelCollect
         Dim vmModel As LKCreditReasonViewModel
 
         vmModel = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        vmModel.LookupChanged("")
+        If vmModel IsNot Nothing Then vmModel.LookupChanged("")
     End Sub
 
     Private m_vmLK As ObservableCollection(Of LKCreditReasonViewModel)
@@ -71,7 +71,8 @@ Public Class LKCreditReasonViewModelCollection : Inherits LKBaseViewModelCollect
             ' A 36-character text with a dash at position 8 is taken as a Guid and matched against
             ' ID. This branch ignores IncludeArchive and LookupTakeNo.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.ID.ToString = LKFilter)
+                If VMLK Is Nothing Then Return Nothing
+                Return VMLK.Where(Function(x) String.Equals(x.ID.ToString, LKFilter, StringComparison.OrdinalIgnoreCase))
             Else
                 'no filter passed, normal operation, filter on visible fields
                 Try
