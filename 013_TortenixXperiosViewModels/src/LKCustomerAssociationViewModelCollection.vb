@@ -13,6 +13,7 @@ Public Class LKCustomerAssociationViewModelCollection
                 If VMLK Is Nothing Then
                     'Start the task only if there is no Getting Data Task running
                     If Not GettingData Then
+                        Me.GettingData = True
                         Dim _Task = Task.Run(Async Function()
                                                  ' A 36-character filter with a hyphen at index 8 has
                                                  ' the shape of a GUID string, so it is looked up as
@@ -28,15 +29,15 @@ Public Class LKCustomerAssociationViewModelCollection
                                                      If Not (Await Me.LoadLargeTableLKRecordsAsync()) AndAlso Me.LKFilter.Length >= 3 Then
                                                          Await Me.LoadLookupItemsAsync("CustomerID like '" & Me.LKFilter.Replace("'", "''") & "%'")
                                                      End If
-                                                     Me.GettingData = False
                                                  End If
+                                                 Me.GettingData = False
                                              End Function)
                     End If
                     ' While VMLK is Nothing the list is empty. Entries appear once the load sets
                     ' VMLK and raises the change for VMFilteredLK.
                     Return Nothing
                 Else
-                    Dim _FilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim _FilteredList As IEnumerable(Of LKCustomerAssociationViewModel) = GetFilteredLKList()
                     If Not _FilteredList Is Nothing Then
                         Return _FilteredList
                     Else
