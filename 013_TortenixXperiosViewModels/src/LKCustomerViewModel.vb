@@ -559,7 +559,7 @@ Public ReadOnly Property Status_Formatted As String
             ' the flag tests run.
             If Not UserGetFormattedValue("Status", sText) Then
                 'unless replaced all flags will be present..
-                If Status And 0 Then
+                If Status = 0 Then
                     If sText <> "" Then sText = sText & " And "
                     sText = sText & "Unconfigured"
                 End If
