@@ -21,6 +21,7 @@ Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKCustomerViewModel)
                 If Me.GettingData Then
                     Return Nothing
                 Else
+                    Me.GettingData = True
                     Task.Run(Async Function()
                                  ' A 36-character filter with a dash at position 8 is taken as
                                  ' GUID text and loaded by CustomerID, lowercased, with single
@@ -37,15 +38,15 @@ Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKCustomerViewModel)
                                              Await LoadLookupItemsAsync("CustomerNo like '" & Me.LKFilter.Replace("'", "''") & "%'")
                                          End If
                                      End If
-                                     Me.GettingData = False
                                  End If
+                                 Me.GettingData = False
                              End Function)
                     ' Callers get Nothing while loading, and LoadLookupItemsAsync raises
                     ' PropertyChanged for VMFilteredLK afterwards so bindings read it again.
                     Return Nothing
                 End If
             Else
-                Dim vmTemp As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim vmTemp As IEnumerable(Of LKCustomerViewModel) = GetFilteredLKList()
                 If vmTemp Is Nothing Then
                     If XperiosViewModel.IncludeArchive Then
                         Return VMLK.Take(XperiosViewModel.LookupTakeNo)
@@ -88,7 +89,7 @@ Private Sub ListChanged(sender As Object, e As EventArgs)
 End Sub
 
 Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(k) k.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK?.Where(Function(k) k.ID = ID).FirstOrDefault()?.LookupChanged("")
 End Sub
 
 ''' <summary>
