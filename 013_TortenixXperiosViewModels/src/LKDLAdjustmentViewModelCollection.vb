@@ -13,9 +13,11 @@ Public Class LKDLAdjustmentViewModelCollection
 
                 If VMLK Is Nothing Then
                     If GettingData Then Return Nothing
+                    GettingData = True
 
 
                     Task.Run(Async Sub()
+                                 Try
                                  If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                                      Await LoadLookupItemsAsync("TransID = '" & LKFilter.ToLower().Replace("'", "''") & "'")
                                      Return
@@ -23,12 +25,14 @@ Public Class LKDLAdjustmentViewModelCollection
                                  If Not (Await LoadLargeTableLKRecordsAsync()) AndAlso LKFilter.Length >= 3 Then
                                      Await LoadLookupItemsAsync("TransNo like '" & LKFilter.Replace("'", "''") & "%'")
                                  End If
-                                 GettingData = False
+                                 Finally
+                                     GettingData = False
+                                 End Try
                              End Sub)
                     Return Nothing
                 End If
 
-                Dim xfilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim xfilteredList As IEnumerable(Of LKDLAdjustmentViewModel) = GetFilteredLKList()
                 If xfilteredList IsNot Nothing Then Return xfilteredList
 
                 If XperiosViewModel.IncludeArchive() Then Return VMLK.Take(XperiosViewModel.LookupTakeNo)
