@@ -45,7 +45,7 @@ Public Class LKDLInvoiceLineViewModelCollection
                     Return Nothing
                 End If
 
-                Dim lstFiltered As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim lstFiltered As IEnumerable(Of LKDLInvoiceLineViewModel) = GetFilteredLKList()
                 If lstFiltered IsNot Nothing Then
                     Return lstFiltered
                 Else
@@ -91,7 +91,7 @@ Public Class LKDLInvoiceLineViewModelCollection
 
     '////////////////////////////////////////////////////////////////////////////////////////////////
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.LKDLInvoiceLineModel.TransLineID = ID).FirstOrDefault.LookupChanged("")
+        VMLK?.Where(Function(x) x.LKDLInvoiceLineModel.TransLineID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
 
     '////////////////////////////////////////////////////////////////////////////////////////////////
@@ -138,6 +138,7 @@ Public Class LKDLInvoiceLineViewModelCollection
 
     '////////////////////////////////////////////////////////////////////////////////////////////////
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
+        If Me.VMFilteredLK Is Nothing Then Exit Function
         If Index = -1 Then
             ' Index -1 selects the first shown, unarchived line from the filtered list, or Nothing
             ' if there is none.
