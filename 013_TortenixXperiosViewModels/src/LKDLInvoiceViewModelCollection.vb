@@ -23,7 +23,7 @@ Public Class LKDLInvoiceViewModelCollection
 
                     Return Nothing
                 End If
-                Dim vmFiltered As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim vmFiltered As IEnumerable(Of LKDLInvoiceViewModel) = GetFilteredLKList()
                 If vmFiltered IsNot Nothing Then
                     Return vmFiltered
                 End If
