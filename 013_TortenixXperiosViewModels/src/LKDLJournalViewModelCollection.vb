@@ -15,14 +15,16 @@ Partial Public Class LKDLJournalViewModelCollection
 #Region "Properties"
 
     ''' <summary>
-    ''' A 36-character filter with a dash as its ninth character is taken as a record id and
+    ''' A 36-character filter with a dash as its ninth character that parses as a record id is
     ''' matched on ID alone. Any other filter goes through the text filter.
     ''' </summary>
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKDLJournalViewModel)
         Get
 
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
+            Dim FilterID As Guid
+            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, FilterID) Then
+                If VMLK Is Nothing Then Return Nothing
+                Return VMLK.Where(Function(x) x.ID = FilterID)
             Else
                 Try
                     ' VMLK is Nothing until a load assigns it, so callers must accept Nothing
