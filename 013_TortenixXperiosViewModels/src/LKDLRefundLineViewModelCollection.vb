@@ -16,6 +16,7 @@ Public Class LKDLRefundLineViewModelCollection
                 ' raises a change for VMFilteredLK so bindings read it again.
                 If VMLK Is Nothing Then
                     If GettingData Then Return Nothing
+                    GettingData = True
                     Task.Run(Async Function()
                                  ' A GUID string is 36 characters with its first hyphen at index
                                  ' 8, so such a filter is looked up exactly by TransLineID,
@@ -29,12 +30,12 @@ Public Class LKDLRefundLineViewModelCollection
                                      If Not (Await LoadLargeTableLKRecordsAsync()) AndAlso LKFilter.Length >= 3 Then
                                          Await LoadLookupItemsAsync("TransID like '" & LKFilter.Replace("'", "''") & "%'")
                                      End If
-                                     GettingData = False
                                  End If
+                                 GettingData = False
                              End Function)
                     Return Nothing
                 End If
-                Dim tmpCollection As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim tmpCollection As IEnumerable(Of LKDLRefundLineViewModel) = GetFilteredLKList()
                 If tmpCollection IsNot Nothing Then Return tmpCollection
                 If XperiosViewModel.IncludeArchive Then
                     Return VMLK.Take(XperiosViewModel.LookupTakeNo)
@@ -63,7 +64,7 @@ Public Class LKDLRefundLineViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
     Public Overrides Sub FilterChanged()
         ' Clearing VMLK makes the next read of VMFilteredLK reload with the new filter.
