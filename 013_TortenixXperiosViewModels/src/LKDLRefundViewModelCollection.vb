@@ -45,7 +45,7 @@ Public Class LKDLRefundViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
     Public Overrides Sub FilterChanged()
         ' Clearing the list makes the next read start a fresh load.
