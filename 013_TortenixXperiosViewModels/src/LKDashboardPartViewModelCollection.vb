@@ -22,29 +22,33 @@ Public Class LKDashboardPartViewModelCollection
                     ' The load runs in the background and the getter returns Nothing at once.
                     ' Results arrive later through the VMFilteredLK change notification or the
                     ' auto-selection.
+                    GettingData = True
                     Task.Run(Async Function()
-                                 ' A 36-character filter with a hyphen at position 8 is taken
-                                 ' as an identifier in text form. The lookup then matches that
-                                 ' exact part instead of a description prefix.
-                                 If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                                     ' Single quotes are doubled so the filter text stays
-                                     ' inside the quoted predicate literal.
-                                     Await LoadLookupItemsAsync("DashboardPart = '" & LKFilter.ToLower().Replace("'", "''") & "'")
-                                     Return
-                                 End If
-                                 ' The description search runs only when
-                                 ' LoadLargeTableLKRecordsAsync returns False and the filter
-                                 ' has at least three characters. Otherwise VMLK stays
-                                 ' Nothing.
-                                 If Not (Await LoadLargeTableLKRecordsAsync()) AndAlso LKFilter.Length >= 3 Then
-                                     Await LoadLookupItemsAsync("DashboardPartDsc like '" & LKFilter.Replace("'", "''") & "%'")
-                                 End If
-                                 GettingData = False
+                                 Try
+                                     ' A 36-character filter with a hyphen at position 8 is taken
+                                     ' as an identifier in text form. The lookup then matches that
+                                     ' exact part instead of a description prefix.
+                                     If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+                                         ' Single quotes are doubled so the filter text stays
+                                         ' inside the quoted predicate literal.
+                                         Await LoadLookupItemsAsync("DashboardPart = '" & LKFilter.ToLower().Replace("'", "''") & "'")
+                                         Return
+                                     End If
+                                     ' The description search runs only when
+                                     ' LoadLargeTableLKRecordsAsync returns False and the filter
+                                     ' has at least three characters. Otherwise VMLK stays
+                                     ' Nothing.
+                                     If Not (Await LoadLargeTableLKRecordsAsync()) AndAlso LKFilter.Length >= 3 Then
+                                         Await LoadLookupItemsAsync("DashboardPartDsc like '" & LKFilter.Replace("'", "''") & "%'")
+                                     End If
+                                 Finally
+                                     GettingData = False
+                                 End Try
                              End Function)
                     Return Nothing
                 End If
 
-                Dim filteredlist As IEnumerable(Of LKContactViewModel) = CType(GetFilteredLKList(), IEnumerable(Of LKContactViewModel))
+                Dim filteredlist As IEnumerable(Of LKDashboardPartViewModel) = CType(GetFilteredLKList(), IEnumerable(Of LKDashboardPartViewModel))
                 If filteredlist IsNot Nothing Then
                     Return CType(filteredlist, IEnumerable(Of LKDashboardPartViewModel))
                 End If
@@ -84,8 +88,9 @@ Public Class LKDashboardPartViewModelCollection
 #Region "CRUD"
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If VMLK Is Nothing Then Return
         Dim dataItem = (From x In VMLK Where x.ID = ID).FirstOrDefault
-        dataItem.LookupChanged("")
+        If dataItem IsNot Nothing Then dataItem.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
@@ -126,8 +131,10 @@ Public Class LKDashboardPartViewModelCollection
     Public Overrides Async Function SetSelectedAsync(ByVal Index As Integer) As Task
         ' Index -1 selects the first part that is shown and not archived.
         If Index = -1 Then
+            Dim filtered = VMFilteredLK
+            If filtered Is Nothing Then Return
             Await SetCurrentLKViewModelAsync(
-                (From x In VMFilteredLK Where x.ShowItem And Not x.Archive).FirstOrDefault()
+                (From x In filtered Where x.ShowItem And Not x.Archive).FirstOrDefault()
             )
 
         Else
