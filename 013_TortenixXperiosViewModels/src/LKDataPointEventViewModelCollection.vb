@@ -16,6 +16,7 @@ Public Class LKDataPointEventViewModelCollection
 				If VMLK Is Nothing Then
 					' While a load is in progress, no second load is started.
 					If GettingData Then Return Nothing
+					GettingData = True
 					' Fire-and-forget load: the getter returns Nothing at once, and the load later
 					' sets VMLK and raises VMFilteredLK so bindings read the property again.
 					Task.Run(Async Function()
@@ -38,10 +39,10 @@ Public Class LKDataPointEventViewModelCollection
 							         End If
 							         GettingData = False
 						         End If
-					         End Function)
+					         End Function).ContinueWith(Sub(t) GettingData = False)
 					Return Nothing
 				Else
-					Dim xReturn As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+					Dim xReturn As IEnumerable(Of LKDataPointEventViewModel) = GetFilteredLKList()
 					If xReturn IsNot Nothing Then
 						Return xReturn
 					Else
@@ -77,8 +78,9 @@ Public Class LKDataPointEventViewModelCollection
 	End Sub
 
 	Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
+		If VMLK Is Nothing Then Return
 		Dim xLK = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-		xLK.LookupChanged("")
+		If xLK IsNot Nothing Then xLK.LookupChanged("")
 	End Sub
 
 	Public Overrides Sub FilterChanged()
@@ -113,11 +115,13 @@ Public Class LKDataPointEventViewModelCollection
 	End Function
 
 	Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
+		Dim xFiltered As IEnumerable(Of LKDataPointEventViewModel) = VMFilteredLK
+		If xFiltered Is Nothing Then Return
 		If Index = -1 Then
 			' Index -1 picks the first shown, non-archived item, or Nothing if there is none.
-			Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ShowItem And Not x.Archive).FirstOrDefault)
+			Await SetCurrentLKViewModelAsync(xFiltered.Where(Function(x) x.ShowItem And Not x.Archive).FirstOrDefault)
 		Else
-			Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))
+			Await SetCurrentLKViewModelAsync(xFiltered(Index))
 		End If
 	End Function
 
