@@ -18,11 +18,12 @@ Public Class LKDataPointViewModelCollection
                     If GettingData = True Then Return Nothing
                     ' The first read with no list starts a background fetch and returns Nothing.
                     ' The loaded list is announced later through PropertyChanged.
+                    GettingData = True
                     Call Task.Run(AddressOf GetDataFromServer)
                     Return Nothing
                 End If
 
-                Dim FilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim FilteredList As IEnumerable(Of LKDataPointViewModel) = GetFilteredLKList()
                 If Not FilteredList Is Nothing Then Return FilteredList
 
                 If XperiosViewModel.IncludeArchive = True Then Return VMLK.Take(XperiosViewModel.LookupTakeNo)
