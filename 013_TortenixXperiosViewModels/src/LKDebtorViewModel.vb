@@ -2245,9 +2245,10 @@ Partial Public Class LKDebtorViewModel
     ''' </summary>
     Public Property ZendevioContactModel As ZendevioContactModel
         Get
-            ' ZendevioLoaded is set as the first step of GetZendevioDetailsAsync. After that first
+            ' ZendevioLoaded is set here, before the load task is queued. After that first
             ' attempt, whether it succeeds or fails, later reads do not start another load.
             If ZendevioContactID IsNot Nothing AndAlso ZendevioLoaded = False Then
+                ZendevioLoaded = True
                 ' The task is started and not awaited. Callers and bindings see the current value
                 ' now and pick up the loaded one through PropertyChanged.
                 Task.Run(Function() GetZendevioDetailsAsync())
