@@ -114,7 +114,7 @@ Public Class LKDefaultImageViewModelCollection
             ' Notifications are raised only when ChangePropertyValue reports a change.
             If ChangePropertyValue(m_DefaultImageType, value) Then
                 MyBase.RaisePropertyChanged("DefaultImageType")
-                MyBase.RaisePropertyChanged("vmFilteredLK")
+                MyBase.RaisePropertyChanged("VMFilteredLK")
             End If
         End Set
     End Property
@@ -126,7 +126,7 @@ Public Class LKDefaultImageViewModelCollection
     Public Overrides Sub ShowFilterChanged()
         ' A type of 0 means no type filter, so GetFilteredLKList returns the base list.
         DefaultImageType = 0
-        MyBase.RaisePropertyChanged("vmFilteredLK")
+        MyBase.RaisePropertyChanged("VMFilteredLK")
     End Sub
 
 
