@@ -12,7 +12,7 @@ Public Class LKDepartmentViewModelCollection
             ' Text that is 36 characters long with a dash at index 8 is treated as a Guid and
             ' matched exactly. Guid.ToString produces lowercase, so the filter must be lowercase
             ' to match. Archive state and the take limit do not apply on this path.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 Return VMLK.Where(Function(x) x.LKDepartmentModel.ID.ToString = LKFilter)
             End If
 
