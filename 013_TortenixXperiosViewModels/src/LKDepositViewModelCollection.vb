@@ -12,10 +12,12 @@ Public Class LKDepositViewModelCollection
 
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKDepositViewModel)
         Get
-            ' A 36-character filter with a hyphen at index 8 is treated as a Guid and matched
+            ' A 36-character filter with a hyphen at index 8 that parses as a Guid is matched
             ' against ID exactly, bypassing the text filter.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
+            Dim FilterID As Guid
+            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, FilterID) Then
+                If VMLK Is Nothing Then Return Nothing
+                Return VMLK.Where(Function(x) x.ID = FilterID)
             Else
                 Try
                     ' Returns Nothing when no list is loaded or filtering throws. It returns the
