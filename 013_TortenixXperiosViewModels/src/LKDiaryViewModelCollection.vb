@@ -25,6 +25,7 @@ Inherits LKBaseViewModelCollection
                 If (VMLK Is Nothing) Then
                     If Me.GettingData Then Return Nothing
 
+                    GettingData = True
                     Task.Run(
                         Async Function()
                             ' A 36-character filter with a hyphen at position 8 is taken as an
@@ -42,8 +43,9 @@ Inherits LKBaseViewModelCollection
                                     End If
                                 End If
 
-                                GettingData = False
                             End If
+
+                            GettingData = False
                         End Function)
 
                     Return Nothing
@@ -51,7 +53,7 @@ Inherits LKBaseViewModelCollection
 
                 ' A non-Nothing result from GetFilteredLKList is returned as is, without the
                 ' archive filter or the count cap.
-                Dim vmLKFiltered As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim vmLKFiltered As IEnumerable(Of LKDiaryViewModel) = GetFilteredLKList()
                 If vmLKFiltered IsNot Nothing Then
                     Return vmLKFiltered
                 End If
@@ -95,7 +97,7 @@ Inherits LKBaseViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
