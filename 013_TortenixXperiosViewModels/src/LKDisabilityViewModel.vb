@@ -21,6 +21,7 @@ Public Class LKDisabilityViewModelCollection
             ' matched exactly against ID.ToString, which is lowercase. This branch ignores the
             ' archive setting and the LookupTakeNo limit.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+                If VMLK Is Nothing Then Return Nothing
                 Return From x In VMLK Where x.ID.ToString = LKFilter
             Else
                 Try
