@@ -22,9 +22,12 @@ Public Class LKDiscountCodeViewModelCollection
             ' A 36-character filter with a hyphen at index 8 is taken as a GUID and matched
             ' exactly on ID, without the archive filter or the LookupTakeNo limit.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8,1) = "-" Then
+                If VMLK Is Nothing Then Return Nothing
+                Dim _id As Guid
+                Dim _isId = Guid.TryParse(LKFilter, _id)
                 Return VMLK.Where(
                     Function(x)
-                        Return (x.ID = Guid.Parse(LKFilter))
+                        Return (_isId AndAlso x.ID = _id)
                     End Function)
             End If
 
