@@ -25,7 +25,7 @@ Public Class LKErrorLogViewModelCollection
 						Return Nothing
 					End If
 				End If
-				Dim LKList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+				Dim LKList As IEnumerable(Of LKErrorLogViewModel) = GetFilteredLKList()
 				If LKList IsNot Nothing Then
 					Return LKList
 				ElseIf XperiosViewModel.IncludeArchive = True Then
@@ -73,8 +73,8 @@ Public Class LKErrorLogViewModelCollection
 	Public Overrides Sub RefreshModifiedItem(ID As Guid)
 		Dim LKVM As LKErrorLogViewModel
 
-		LKVM = Me.VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-		LKVM.LookupChanged("")
+		LKVM = Me.VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault
+		LKVM?.LookupChanged("")
 	End Sub
 
 
