@@ -24,9 +24,19 @@ Public Class LKEventDelegateExtraViewModel
         End Get
         Set(value As LKEventDelegateExtraModel)
             MyBase.LKBaseModel = value
-            ' Only this property name is raised. Bindings to Cost, Notes and the other derived
-            ' properties get no change notice from this setter.
+            ' This property name is raised, and so are Cost, Notes and the other derived
+            ' properties that read the model.
             RaisePropertyChanged("LKEventDelegateExtraModel")
+            RaisePropertyChanged("ID")
+            RaisePropertyChanged("EventExtra")
+            RaisePropertyChanged("EventDelegate")
+            RaisePropertyChanged("Cost")
+            RaisePropertyChanged("Cost_Formatted")
+            RaisePropertyChanged("Cost_Visible")
+            RaisePropertyChanged("VATCode")
+            RaisePropertyChanged("Notes")
+            RaisePropertyChanged("Notes_Visible")
+            RaisePropertyChanged("DisplayName")
         End Set
     End Property
     Public Overrides ReadOnly Property ID As Guid
