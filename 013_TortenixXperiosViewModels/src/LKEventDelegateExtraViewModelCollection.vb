@@ -33,7 +33,10 @@ Inherits LKBaseViewModelCollection
                     ' The load is started and not awaited, so this read returns Nothing.
                     ' LoadLookupItemsAsync later sets VMLK and raises VMFilteredLK, and bindings
                     ' then read the list again.
+                    GettingData = True
+
                     Dim MyTask = Task.Run(Async Function()
+                                              Try
 
                                               'Large tables use this method to load the current record or the last nn records...
                                               If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
@@ -58,9 +61,11 @@ Inherits LKBaseViewModelCollection
 
                                                   End If
 
-                                                  GettingData = False
-
                                               End If
+
+                                              Finally
+                                                  GettingData = False
+                                              End Try
 
                                           End Function)
 
@@ -138,8 +143,8 @@ Inherits LKBaseViewModelCollection
     ''' </summary>
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
-        ' VMLK must be loaded and must hold an item with this ID, or this line throws.
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault().LookupChanged("")
+        ' Nothing happens if VMLK is not loaded or holds no item with this ID.
+        VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault()?.LookupChanged("")
 
     End Sub
 
