@@ -15,22 +15,26 @@ Public Class LKEventDelegateViewModelCollection
           End If
           ' The load runs in the background and this read returns Nothing; LoadLookupItemsAsync
           ' later replaces VMLK and signals the new list.
+          GettingData = True
           Task.Run(Async Function()
-                     ' A 36-character filter with a dash at position 9 is treated as an ID and
-                     ' fetched exactly, in lower case; any other text is a prefix match on
-                     ' EventID.
-                     If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                       ' Single quotes are doubled to keep the filter inside the quoted literal,
-                       ' so it's becomes it''s.
-                       Await LoadLookupItemsAsync($"EventDelegate = '{LKFilter.ToLower.Replace("'", "''")}'")
-                     Else
-                       ' The prefix search runs only when LoadLargeTableLKRecordsAsync returns
-                       ' False and the filter has at least three characters.
-                       If Not (Await LoadLargeTableLKRecordsAsync() OrElse LKFilter.Length < 3) Then
-                         Await LoadLookupItemsAsync($"EventID like '{LKFilter.Replace("'", "''")}%'")
+                     Try
+                       ' A 36-character filter with a dash at position 9 is treated as an ID and
+                       ' fetched exactly, in lower case; any other text is a prefix match on
+                       ' EventID.
+                       If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+                         ' Single quotes are doubled to keep the filter inside the quoted literal,
+                         ' so it's becomes it''s.
+                         Await LoadLookupItemsAsync($"EventDelegate = '{LKFilter.ToLower.Replace("'", "''")}'")
+                       Else
+                         ' The prefix search runs only when LoadLargeTableLKRecordsAsync returns
+                         ' False and the filter has at least three characters.
+                         If Not (Await LoadLargeTableLKRecordsAsync() OrElse LKFilter.Length < 3) Then
+                           Await LoadLookupItemsAsync($"EventID like '{LKFilter.Replace("'", "''")}%'")
+                         End If
                        End If
+                     Finally
                        GettingData = False
-                     End If
+                     End Try
                    End Function)
           Return Nothing
         End If
@@ -79,7 +83,7 @@ Public Class LKEventDelegateViewModelCollection
   End Sub
 
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
-    VMLK.Where(Function(x) x.LKEventDelegateModel.ID = ID).FirstOrDefault.LookupChanged("")
+    VMLK?.Where(Function(x) x.LKEventDelegateModel.ID = ID).FirstOrDefault?.LookupChanged("")
   End Sub
 
 
