@@ -17,7 +17,9 @@ Public Class LKEventExtraViewModelCollection
 						Return Nothing
 					Else
 						' GO GET THE DATA
+						Me.GettingData = True
 						Call Task.Run(Async Function() As Task
+							Try
 							If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
 								Await Me.LoadLookupItemsAsync("EventExtra = '" & Me.LKFilter.ToLower().Replace("'", "''") & "'")
 							Else
@@ -26,12 +28,15 @@ Public Class LKEventExtraViewModelCollection
 								End If
 								Me.GettingData = False
 							End If
+							Finally
+								Me.GettingData = False
+							End Try
 						End Function)
 						Return Nothing
 					End If
 				Else
 
-					Dim lstFiltered As IEnumerable(Of LKContactViewModel) = Me.GetFilteredLKList
+					Dim lstFiltered As IEnumerable(Of LKEventExtraViewModel) = Me.GetFilteredLKList
 					If Not lstFiltered Is Nothing Then
 						Return lstFiltered
 					Else
@@ -78,8 +83,9 @@ Public Class LKEventExtraViewModelCollection
 	End Sub
 
 	Public Overrides Sub RefreshModifiedItem(ID As Guid)
+		If Me.VMLK Is Nothing Then Exit Sub
 		Dim m = Me.VMLK.Where(Function(f) f.LKEventExtraModel.ID = ID).FirstOrDefault
-		m.LookupChanged("")
+		If Not m Is Nothing Then m.LookupChanged("")
 	End Sub
 
 	Public Overrides Sub FilterChanged()
