@@ -24,7 +24,7 @@ Public Class LKExamBoardCentreViewModelCollection
 	Private m_vmLK As ObservableCollection(Of LKExamBoardCentreViewModel)
 	Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
-		VMLK.Where(Function(x) x.ID = ID).FirstOrDefault().LookupChanged("")
+		VMLK.Where(Function(x) x.ID = ID).FirstOrDefault()?.LookupChanged("")
 	End Sub
 	''' <summary>
 	''' The collection of loadedLKs
