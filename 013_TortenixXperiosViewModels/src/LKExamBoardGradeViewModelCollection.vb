@@ -15,10 +15,10 @@ Public Class LKExamBoardGradeViewModelCollection
 		Get
 			Try
 				' A 36-character filter with a hyphen at index 8 has the layout of a GUID
-				' string; this branch still matches by description prefix and applies neither
+				' string; this branch matches by ID and applies neither
 				' the archive rule nor the take cap.
 				If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-					Return VMLK.Where(Function(x) x.ExamBoardGradeDsc.ToLower.StartsWith(LKFilter.ToLower))
+					Return VMLK.Where(Function(x) x.ID.ToString.ToLower = LKFilter.ToLower)
 				End If
 
 				If VMLK Is Nothing Then Return Nothing
@@ -65,7 +65,7 @@ Public Class LKExamBoardGradeViewModelCollection
 	End Sub
 
 	Public Overrides Sub RefreshModifiedItem(ID As Guid)
-		VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+		VMLK.Where(Function(x) x.ID = ID).FirstOrDefault?.LookupChanged("")
 	End Sub
 
 	Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of Core.ServerReplyContext)
