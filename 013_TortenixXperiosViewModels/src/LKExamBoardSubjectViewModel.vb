@@ -18,7 +18,7 @@ Public Class LKExamBoardSubjectViewModelCollection
          ' A 36-character filter with a hyphen at index 8 matches the 8-4-4-4-12 GUID text shape,
          ' for example "1b4e28ba-2fa1-11d2-883f-0016d3cca427". Such a filter picks one entry by
          ' its ID string instead of running the text filter.
-         If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+         If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
             Return VMLK.Where(Function(x) x.ID.ToString = LKFilter)
          Else
             Try
@@ -73,7 +73,8 @@ Public Class LKExamBoardSubjectViewModelCollection
 
 
    Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
-      VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+      Dim item = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
+      If item IsNot Nothing Then item.LookupChanged("")
    End Sub
 
    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
