@@ -20,7 +20,7 @@ Public Class LKExamBoardViewModelCollection
             ' A filter shaped like GUID text (36 characters, hyphen at index 8) is matched by
             ' name prefix only, with neither the archive rule nor the LookupTakeNo limit
             ' applied.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 Return VMLK.Where(Function(x) x.ExamBoardName.ToLower.StartsWith(Me.LKFilter.ToLower))
             Else
                 Try
@@ -91,7 +91,7 @@ Public Class LKExamBoardViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
         Dim TmpLK = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        TmpLK.LookupChanged("")
+        If TmpLK IsNot Nothing Then TmpLK.LookupChanged("")
 
     End Sub
 #End Region
