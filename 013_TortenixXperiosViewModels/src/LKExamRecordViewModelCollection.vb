@@ -9,7 +9,7 @@ Public Class LKExamRecordViewModelCollection
         Get
             ' A 36-character filter with a hyphen at position 8 is taken as a record id in GUID
             ' form and matched exactly on ID. Any other text goes to the general filter.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 Return VMLK.Where(Function(c) c.ID = Guid.Parse(LKFilter))
             Else
                 Try
@@ -55,7 +55,8 @@ Public Class LKExamRecordViewModelCollection
 #Region "Public methods"
     'For the parent collection to call as necessary
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+        Dim Item As LKExamRecordViewModel = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
+        If Item IsNot Nothing Then Item.LookupChanged("")
     End Sub
 
     ''' <summary>
