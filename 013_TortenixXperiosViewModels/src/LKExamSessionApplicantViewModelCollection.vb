@@ -33,7 +33,7 @@ Public Class LKExamSessionApplicantViewModelCollection : Inherits LKBaseViewMode
             Return Nothing
           End If
         End If
-        Dim m As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+        Dim m As IEnumerable(Of LKExamSessionApplicantViewModel) = GetFilteredLKList()
         If Not m Is Nothing Then
           Return m
         ElseIf XperiosViewModel.IncludeArchive Then
@@ -69,7 +69,7 @@ Public Class LKExamSessionApplicantViewModelCollection : Inherits LKBaseViewMode
   End Sub
 
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
-    VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+    VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault?.LookupChanged("")
   End Sub
 
   Public Overrides Sub FilterChanged()
