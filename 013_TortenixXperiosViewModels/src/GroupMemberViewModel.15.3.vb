@@ -527,7 +527,7 @@ Partial Public Class GroupMemberViewModel
 
             ' This goes through the same getter as the other InviteAuditionApplicant_ values, so
             ' it is empty until the background fetch has filled the cached record.
-            Return InviteAuditionApplicant_AuditionApplicantLK?.Audition
+            Return If(InviteAuditionApplicant_AuditionApplicantLK?.Audition, Guid.Empty)
         End Get
 
     End Property
