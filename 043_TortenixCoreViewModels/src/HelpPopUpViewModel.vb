@@ -88,9 +88,9 @@ Partial Public Class HelpPopupViewModel
                 RaisePropertyChanged("HelpText")
 
                 ' Seconds shown: 5 plus one per 15 characters, at least 10. A 60-character text
-                ' gives 5 + 4 = 9, raised to 10; 150 characters give 5 + 10 = 15. HelpText must
-                ' not be set to Nothing here.
-                Dim res As Integer = 5 + HelpText.Length \ 15
+                ' gives 5 + 4 = 9, raised to 10; 150 characters give 5 + 10 = 15. Nothing counts
+                ' as no characters.
+                Dim res As Integer = 5 + Len(HelpText) \ 15
                 If res < 10 Then
                     DisplayPeriod = 10
                 Else
