@@ -345,7 +345,7 @@ Partial Public Class HireViewModel
             ' A non-zero design value, so the amount stays visible under the Entity rule and
             ' formats as currency in the designer.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return ProgressedFrom_HireLK?.Bursary1Amt
+            Return If(ProgressedFrom_HireLK?.Bursary1Amt, 0D)
         End Get
     End Property
     Public ReadOnly Property ProgressedFrom_Bursary1Amt_Formatted As String
@@ -398,7 +398,7 @@ Partial Public Class HireViewModel
     Public ReadOnly Property ProgressedFrom_Bursary2Amt As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return ProgressedFrom_HireLK?.Bursary2Amt
+            Return If(ProgressedFrom_HireLK?.Bursary2Amt, 0D)
         End Get
     End Property
     Public ReadOnly Property ProgressedFrom_Bursary2Amt_Formatted As String
@@ -525,7 +525,7 @@ Partial Public Class HireViewModel
     Public ReadOnly Property ProgressedFrom_Discount As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return ProgressedFrom_HireLK?.Discount
+            Return If(ProgressedFrom_HireLK?.Discount, 0D)
         End Get
     End Property
     Public ReadOnly Property ProgressedFrom_Discount_Formatted As String

@@ -273,7 +273,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return ProgressedFrom_HireLK?.ResourcesAssigned
+                Return If(ProgressedFrom_HireLK?.ResourcesAssigned, False)
             End If
         End Get
     End Property
@@ -640,7 +640,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return ProgressedFrom_HireLK?.DeliveryOffered
+                Return If(ProgressedFrom_HireLK?.DeliveryOffered, False)
             End If
         End Get
     End Property
@@ -683,7 +683,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return ProgressedFrom_HireLK?.DeliveryRequired
+                Return If(ProgressedFrom_HireLK?.DeliveryRequired, False)
             End If
         End Get
     End Property
@@ -725,7 +725,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return ProgressedFrom_HireLK?.DepositRequired
+                Return If(ProgressedFrom_HireLK?.DepositRequired, False)
             End If
         End Get
     End Property

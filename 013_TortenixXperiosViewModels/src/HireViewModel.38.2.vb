@@ -29,7 +29,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.ProgressedFrom_HireLK?.SubsidyAmt
+                Return If(Me.ProgressedFrom_HireLK?.SubsidyAmt, 0D)
             End If
         End Get
     End Property
@@ -134,7 +134,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.ProgressedFrom_HireLK?.SiblingDiscountValue
+                Return If(Me.ProgressedFrom_HireLK?.SiblingDiscountValue, 0.0F)
             End If
         End Get
     End Property
@@ -191,7 +191,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.ProgressedFrom_HireLK?.SiblingDiscount
+                Return If(Me.ProgressedFrom_HireLK?.SiblingDiscount, 0D)
             End If
         End Get
     End Property
@@ -249,7 +249,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.ProgressedFrom_HireLK?.GoodsValue
+                Return If(Me.ProgressedFrom_HireLK?.GoodsValue, 0D)
             End If
         End Get
     End Property
@@ -306,7 +306,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.ProgressedFrom_HireLK?.VATValue
+                Return If(Me.ProgressedFrom_HireLK?.VATValue, 0D)
             End If
         End Get
     End Property

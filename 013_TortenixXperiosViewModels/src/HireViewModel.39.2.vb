@@ -69,7 +69,7 @@ Partial Public Class HireViewModel
             ' previewed.
             If Bootstrapper.IsDesignMode Then Return 1.0
 
-            Return ProgressedFrom_HireLK?.DeliveryAmt
+            Return If(ProgressedFrom_HireLK?.DeliveryAmt, 0D)
         End Get
     End Property
 
@@ -144,7 +144,7 @@ Partial Public Class HireViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return 1.0
 
-            Return ProgressedFrom_HireLK?.DeliveryVATValue
+            Return If(ProgressedFrom_HireLK?.DeliveryVATValue, 0D)
         End Get
     End Property
 

@@ -47,7 +47,7 @@ Partial Public Class HireViewModel
             If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
             ' The null-conditional keeps this from throwing NullReferenceException when
             ' ProgressedFrom_HireLK is Nothing.
-            Return ProgressedFrom_HireLK?.DepositAmt
+            Return If(ProgressedFrom_HireLK?.DepositAmt, 0D)
         End Get
     End Property
     Public ReadOnly Property ProgressedFrom_DepositAmt_Formatted As String
