@@ -411,10 +411,8 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                ' Outside design mode the link must be set. When it is Nothing, ?. gives an empty
-                ' Guid?, and converting that to the non-nullable Guid return type throws
-                ' InvalidOperationException.
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.TransID
+                ' When the link is Nothing, ?. gives an empty Guid?, which is read as an empty Guid.
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.TransID, Guid.Empty)
             End If
         End Get
     End Property
@@ -460,10 +458,8 @@ Partial Public Class HireViewModel
                 ' in the designer.
                 Return 1
             Else
-                ' The same precondition applies here. An empty Integer? from ?. cannot become the
-                ' Integer return value and throws, so callers must not read this before the link
-                ' exists.
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.TransLineNo
+                ' An empty Integer? from ?. is read as 0.
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.TransLineNo, 0)
             End If
         End Get
     End Property
@@ -508,8 +504,8 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                ' Non-nullable Guid return, so a missing link throws instead of returning a value.
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.VATCode
+                ' A missing link is read as an empty Guid.
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.VATCode, Guid.Empty)
             End If
         End Get
     End Property
@@ -556,10 +552,9 @@ Partial Public Class HireViewModel
                 ' designer.
                 Return decimal.One
             Else
-                ' Decimal return from a nullable lookup, so a missing link throws here too. The
-                ' Formatted and Visible properties below read this getter, so they inherit the
-                ' same precondition.
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.VATRate
+                ' A missing link is read as 0, which the Formatted and Visible properties below
+                ' also see.
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.VATRate, 0D)
             End If
         End Get
     End Property
@@ -619,8 +614,8 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return decimal.One
             Else
-                ' Non-nullable Decimal, so the link must be present outside design mode.
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.Cost
+                ' A missing link is read as 0.
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.Cost, 0D)
             End If
         End Get
     End Property
@@ -723,8 +718,8 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return decimal.One
             Else
-                ' Non-nullable Decimal, so the link must be present outside design mode.
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.SubsidyAmt
+                ' A missing link is read as 0.
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.SubsidyAmt, 0D)
             End If
         End Get
     End Property
@@ -914,8 +909,8 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return decimal.One
             Else
-                ' Non-nullable Decimal, so the link must be present outside design mode.
-                Return Term3InvoiceLineID_DLInvoiceLineLK?.Bursary1Amt
+                ' A missing link is read as 0.
+                Return If(Term3InvoiceLineID_DLInvoiceLineLK?.Bursary1Amt, 0D)
             End If
         End Get
     End Property

@@ -412,7 +412,7 @@ Partial Public Class HireViewModel
         ' shows the field in the designer.
         Return 1
       Else
-        Return Me.Term3InvoiceLineID_DLInvoiceLineLK?.PaidValue
+        Return If(Me.Term3InvoiceLineID_DLInvoiceLineLK?.PaidValue, 0D)
       End If
     End Get
   End Property

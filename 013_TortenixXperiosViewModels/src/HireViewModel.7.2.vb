@@ -141,7 +141,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.Term3InvoiceLineID_DLInvoiceLineLK?.SiblingDiscountValue
+                Return If(Me.Term3InvoiceLineID_DLInvoiceLineLK?.SiblingDiscountValue, 0.0F)
             End If
         End Get
     End Property
@@ -236,7 +236,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.Term3InvoiceLineID_DLInvoiceLineLK?.MultiDiscountValue
+                Return If(Me.Term3InvoiceLineID_DLInvoiceLineLK?.MultiDiscountValue, 0.0F)
             End If
         End Get
     End Property
