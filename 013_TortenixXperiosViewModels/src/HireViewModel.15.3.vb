@@ -87,7 +87,7 @@ Partial Public Class HireViewModel
             ' Designer sample value. It is non-zero, so a CONTROLLED check on it would show the
             ' field.
             If Bootstrapper.IsDesignMode Then Return Decimal.One
-            Return Debtor_DebtorLK()?.OutstandingBalance
+            Return If(Debtor_DebtorLK()?.OutstandingBalance, 0D)
         End Get
     End Property
 
@@ -149,7 +149,7 @@ Partial Public Class HireViewModel
     Public ReadOnly Property Debtor_ScheduledPayments As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return Decimal.One
-            Return Debtor_DebtorLK()?.ScheduledPayments
+            Return If(Debtor_DebtorLK()?.ScheduledPayments, 0D)
         End Get
     End Property
 
@@ -558,7 +558,7 @@ Partial Public Class HireViewModel
             If Bootstrapper.IsDesignMode Then Return False
             ' A Boolean has no empty state, so the matching _Visible property does not test this
             ' value.
-            Return Debtor_DebtorLK()?.Individual
+            Return If(Debtor_DebtorLK()?.Individual, False)
         End Get
     End Property
 
@@ -597,7 +597,7 @@ Partial Public Class HireViewModel
             ' Designer sample. It is not Undefined, so a CONTROLLED check on it would show the
             ' field.
             If Bootstrapper.IsDesignMode Then Return ContactCategoryEnum.Debtor
-            Return Debtor_DebtorLK()?.ContactCategory
+            Return If(Debtor_DebtorLK()?.ContactCategory, 0)
         End Get
     End Property
 
