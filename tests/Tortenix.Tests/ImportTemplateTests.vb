@@ -10,7 +10,8 @@ Imports Xunit
 ' AddPupilManagerViewModel copies it out of 013's resources) carries the name and version the reader
 ' checks and a heading for each such column, in the type's order. A V5 sheet row's parent (049's
 ' workbooks, e.g. StudyWB's cross reference) is first matched against the parents that earlier rows
-' queued (ImportParent.FindMatch).
+' queued (ImportParent.FindMatch), and so is an Xperios row's (013's InstrumentWB, SchoolActivityWB,
+' GroupWB).
 Public Class ImportTemplateTests
 
     <Fact>
@@ -41,6 +42,13 @@ Public Class ImportTemplateTests
         Dim Queued As New Tortenix.ViewModels.ImportParent With {.Title = "Mrs", .FirstName = "J", .LastName = "Smith", .PrivateEmail = "smith@example.org"}
 
         Assert.True(Queued.FindMatch("Mrs", "", "Smith", "", "smith@example.org", "", ""))
+    End Sub
+
+    <Fact>
+    Public Sub AnXperiosRowWithNoParentFirstNameMatchesAQueuedParentKnownByAnInitial()
+        Dim Queued As New Tortenix.Xperios.ViewModels.ImportParent With {.Title = "", .FirstName = "J", .LastName = "Smith", .AddressLine1 = "4 Mill Lane"}
+
+        Assert.True(Queued.FindMatch("", "", "Smith", "4 Mill Lane", "", "", ""))
     End Sub
 
 End Class
