@@ -5,9 +5,9 @@ Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
 ' The consultation event's save check, the ledger adjustment's load, the study member's save, the
-' journal's invoice lookup, the membership's invitation lookup and the membership's fee reaching its
-' card, each run from 013's view models against the data server's stand-in with the customer's
-' database picked.
+' journal's invoice lookup, the membership's invitation lookup, the membership's fee reaching its
+' card and the group card's delete, each run from 013's view models against the data server's
+' stand-in with the customer's database picked.
 <Collection("LocalDatabase")>
 Public Class CardChecksAndLookupsTests
     Inherits XperiosStandInTests
@@ -164,6 +164,41 @@ Public Class CardChecksAndLookupsTests
         Await Member.EnsureInviteAuditionApplicant_AuditionApplicantLKLoadedAsync()
 
         Assert.Equal(Applicant.AuditionApplicant, Member.InviteAuditionApplicant_AuditionApplicantLK.ID)
+        Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
+    End Function
+
+    ''' <summary>
+    ''' A group deleted on its card while the console's group list holds only another group: the
+    ''' delete reaches the server and the local store.
+    ''' </summary>
+    <Fact>
+    Public Async Function GroupDeletedOnItsCardLeavesTheServerAndTheLocalStoreWhenTheListLacksIt() As Task
+        Await PickDatabaseAsync()
+        Dim Group As New GroupModel With {.GroupDsc = "Junior Choir"}
+        Using Proxy As New GroupProxy
+            Assert.True(Proxy.ValidateLocalTable().Success)
+            Assert.True((Await Proxy.UpdateGroupToSyncAsync(True, Group)).Success)
+            Assert.True((Await Proxy.UpdateGroupModelAsync(Group)).Success)
+        End Using
+        XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel = New DisplayContainerViewModel With {.LKViewModelCollection = New LKGroupViewModelCollection With {
+            .VMLK = New Collections.ObjectModel.ObservableCollection(Of LKGroupViewModel) From {New LKGroupViewModel With {.LKGroupModel = New LKGroupModel With {.GroupID = Guid.NewGuid, .GroupDsc = "Senior Choir"}}}}}
+        Dim Card As New GroupViewModel
+        Card.RecordCardViewModelCreate(New LKGroupViewModel With {.LKGroupModel = New LKGroupModel With {.GroupID = Group.GroupID, .GroupDsc = Group.GroupDsc}},
+                                       New Tortenix.Core.ViewModels.MenuItem With {.ItemKey = "Group", .ItemClass = "Group", .ItemType = Tortenix.Core.ViewModels.MenuCommandType.RecordCard})
+        Assert.True((Await Card.LoadSelectedRecordCardAsync()).Success)
+
+        Dim Deleted = Await Card.DeleteAsync("Junior Choir", False)
+
+        Assert.True(Deleted.Success, Deleted.ErrorContext?.Message)
+        Using Proxy As New GroupProxy
+            Assert.Null((Await Proxy.GetGroupModelAsync(Group.GroupID, 0)).Model)
+        End Using
+        Using Conn As New Tortenix.Xperios.Shared.DataProxy.DatabaseConnection
+            Using Read As New Microsoft.Data.Sqlite.SqliteCommand("select count(*) from tblGroup where GroupID = @GroupID", Conn.Connection)
+                Read.Parameters.AddWithValue("@GroupID", Group.GroupID.ToString)
+                Assert.Equal(0L, CLng(Read.ExecuteScalar()))
+            End Using
+        End Using
         Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
     End Function
 
