@@ -6,7 +6,8 @@ Imports Xunit
 
 ''' <summary>
 ''' A lookup list whose table holds a row, opened from the menu of the console started
-''' against the data server's stand-in (stubs/DataServer), loads with nothing current.
+''' against the data server's stand-in (stubs/DataServer), loads with nothing current; a loaded
+''' list shows its rows while no filter is typed.
 ''' </summary>
 <Collection("LocalDatabase")>
 Public Class LookupListLoadTests
@@ -45,5 +46,18 @@ Public Class LookupListLoadTests
         Assert.Equal("Tuition income", Assert.Single(Announced.Task.Result.VMFilteredLK).LKLedgerCodeModel.LedgerCodeDsc)
         Assert.Empty(Answers.Errors)
     End Function
+
+    ''' <summary>
+    ''' Error Log's list with two errors loaded and no filter typed shows both, the newest first.
+    ''' </summary>
+    <Fact>
+    Public Sub ErrorLogListWithNoFilterShowsItsLoadedErrorsNewestFirst()
+        Dim List As New LKErrorLogViewModelCollection
+        List.VMLK = New Collections.ObjectModel.ObservableCollection(Of LKErrorLogViewModel) From {
+            New LKErrorLogViewModel With {.LKErrorLogModel = New LKErrorLogModel With {.ErrorLogDsc = "Sync failed", .DateTimeStamp = New Date(2026, 3, 1, 9, 0, 0)}},
+            New LKErrorLogViewModel With {.LKErrorLogModel = New LKErrorLogModel With {.ErrorLogDsc = "Printer offline", .DateTimeStamp = New Date(2026, 3, 2, 9, 0, 0)}}}
+
+        Assert.Equal({"Printer offline", "Sync failed"}, List.VMFilteredLK?.Select(Function(x) x.ErrorLogDsc))
+    End Sub
 
 End Class
