@@ -118,12 +118,14 @@ Partial Public Class ExamSessionApplicantViewModel
     End Property
     Public ReadOnly Property SelectedLKExamSessionGradeViewModel As LKExamSessionGradeViewModel
         Get
-            If ExamSessionGradeLK Is Nothing OrElse ExamSessionGrade_ExamSessionGradeLK Is Nothing Then
+            If ExamSessionGradeLK Is Nothing Then
                 Return Nothing
             End If
+            Dim LkData As LKExamSessionGradeViewModel = Me.ExamSessionGrade_ExamSessionGradeLK
+            If LkData Is Nothing Then Return Nothing
             ' Returns Nothing until the lookup has loaded. If several rows carry the same grade,
             ' the first one wins.
-            Return ExamSessionGradeLK.Where(Function(t) t.ID = ExamSessionGrade_ExamSessionGradeLK.ID).FirstOrDefault
+            Return ExamSessionGradeLK.Where(Function(t) t.ID = LkData.ID).FirstOrDefault
         End Get
     End Property
 
