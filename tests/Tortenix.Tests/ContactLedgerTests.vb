@@ -39,13 +39,7 @@ Public Class ContactLedgerTests
         Using Proxy As New AcademicYearProxy
             Assert.True((Await Proxy.UpdateAcademicYearModelAsync(Year)).Success)
         End Using
-        Dim Debtor As New ContactModel With {.ContactName = Name, .Email = "payer@example.org", .Individual = True, .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategoryDebtor}
-        Using Proxy As New ContactProxy
-            Assert.True((Await Proxy.UpdateContactModelAsync(Debtor)).Success)
-        End Using
-        Using Proxy As New DebtorProxy
-            Assert.True((Await Proxy.UpdateDebtorModelAsync(New DebtorModel With {.Debtor = Debtor.ContactID, .ContactModel = Debtor})).Success)
-        End Using
+        Dim Debtor = Await StoreDebtorContactAsync(Name, "payer@example.org")
         Return (Debtor, Year)
     End Function
 

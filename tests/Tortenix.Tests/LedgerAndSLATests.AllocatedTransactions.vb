@@ -11,7 +11,7 @@ Partial Public Class LedgerAndSLATests
     Public Async Function InvoiceListsItsAllocatedTransactionsByDateAndARejectedRefundOnlyWhenAsked() As Task
         Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Await StoreAcademicYearAsync()
-        Dim Debtor = Await StoreDebtorAsync("Lea Marsh")
+        Dim Debtor = Await StoreDebtorContactAsync("Lea Marsh")
         Dim Fees As New DLInvoiceModel With {.TransNo = 5, .TransDate = Date.Today.AddDays(-10), .Debtor = Debtor.ContactID, .TransValue = 120, .Status = "N", .InvoiceHeading = "Lessons"}
         Dim Other As New DLInvoiceModel With {.TransNo = 6, .TransDate = Date.Today.AddDays(-9), .Debtor = Debtor.ContactID, .TransValue = 80, .Status = "N", .InvoiceHeading = "Exams"}
         Using Proxy As New DLInvoiceProxy

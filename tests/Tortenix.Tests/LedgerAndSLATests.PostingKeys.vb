@@ -16,7 +16,7 @@ Partial Public Class LedgerAndSLATests
     Private Async Function OpenDebtorInvoiceAsync(Name As String, TabIndex As DebtorViewModel.TabIndexEnum, Optional WithPlan As Boolean = False) As Task(Of (Card As ContactViewModel, Debtor As ContactModel, Invoice As DLInvoiceModel))
         Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim Year = Await StoreAcademicYearAsync()
-        Dim Debtor = Await StoreDebtorAsync(Name, "payer@example.org")
+        Dim Debtor = Await StoreDebtorContactAsync(Name, "payer@example.org")
         Dim Plan As New PaymentScheduleModel With {.Debtor = Debtor.ContactID, .AcademicYear = Year.AcademicYear, .InstallmentOption = "M", .Status = "A"}
         If WithPlan Then
             Using Proxy As New PaymentScheduleProxy

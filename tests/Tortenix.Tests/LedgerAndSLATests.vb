@@ -49,20 +49,6 @@ Public Class LedgerAndSLATests
     End Function
 
     ''' <summary>
-    ''' A debtor contact and its debtor record, stored as the debtor card saves them.
-    ''' </summary>
-    Private Shared Async Function StoreDebtorAsync(Name As String, Optional Email As String = "") As Task(Of ContactModel)
-        Dim Debtor As New ContactModel With {.ContactName = Name, .Email = Email, .Individual = True, .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategoryDebtor}
-        Using Proxy As New ContactProxy
-            Assert.True((Await Proxy.UpdateContactModelAsync(Debtor)).Success)
-        End Using
-        Using Proxy As New DebtorProxy
-            Assert.True((Await Proxy.UpdateDebtorModelAsync(New DebtorModel With {.Debtor = Debtor.ContactID, .ContactModel = Debtor})).Success)
-        End Using
-        Return Debtor
-    End Function
-
-    ''' <summary>
     ''' The current academic year (from StartAcademicYearMonth) with its three terms stored on the server.
     ''' </summary>
     Private Async Function StoreAcademicYearAsync() As Task(Of AcademicYearModel)
@@ -149,7 +135,7 @@ Public Class LedgerAndSLATests
     Public Async Function ReAllocatedReceiptIsSavedOnTheInvoiceChosenInTheDialog() As Task
         Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Await StoreAcademicYearAsync()
-        Dim Debtor = Await StoreDebtorAsync("Sam Reid")
+        Dim Debtor = Await StoreDebtorContactAsync("Sam Reid")
         Dim Autumn As New DLInvoiceModel With {.TransNo = 1, .Debtor = Debtor.ContactID, .TransValue = 120, .Status = "N", .InvoiceHeading = "Autumn lessons"}
         Dim Spring As New DLInvoiceModel With {.TransNo = 2, .Debtor = Debtor.ContactID, .TransValue = 90, .Status = "N", .InvoiceHeading = "Spring lessons"}
         Using Proxy As New DLInvoiceProxy
@@ -195,7 +181,7 @@ Public Class LedgerAndSLATests
     Public Async Function TermlyScheduleKeyPlansOnePaymentForEachOpenTerm() As Task
         Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
         Dim Year = Await StoreAcademicYearAsync()
-        Dim Debtor = Await StoreDebtorAsync("Ana Lopes")
+        Dim Debtor = Await StoreDebtorContactAsync("Ana Lopes")
         ' A yearly invoice of 120 paid by a monthly plan of two pending payments.
         Dim Plan As New PaymentScheduleModel With {.Debtor = Debtor.ContactID, .AcademicYear = Year.AcademicYear, .InstallmentOption = "M", .Status = "A"}
         Using Proxy As New PaymentScheduleProxy
@@ -238,7 +224,7 @@ Public Class LedgerAndSLATests
         Using Proxy As New AcademicYearProxy
             Assert.True((Await Proxy.UpdateAcademicYearModelAsync(Year)).Success)
         End Using
-        Dim Debtor = Await StoreDebtorAsync("Ivo Kent")
+        Dim Debtor = Await StoreDebtorContactAsync("Ivo Kent")
         ' An invoice of 120 on a monthly plan of two payments of 60: the first taken today, and its receipt
         ' stored; the second pending.
         Dim Plan As New PaymentScheduleModel With {.Debtor = Debtor.ContactID, .AcademicYear = Year.AcademicYear, .InstallmentOption = "M", .Status = "A"}

@@ -117,6 +117,20 @@ Public MustInherit Class XperiosStandInTests
     End Function
 
     ''' <summary>
+    ''' A debtor contact and its debtor record, stored as the debtor card saves them.
+    ''' </summary>
+    Protected Shared Async Function StoreDebtorContactAsync(Name As String, Optional Email As String = "") As Task(Of ContactModel)
+        Dim Debtor As New ContactModel With {.ContactName = Name, .Email = Email, .Individual = True, .ContactCategory = XperiosEnums.ContactCategoryEnum.ContactCategoryDebtor}
+        Using Proxy As New ContactProxy
+            Assert.True((Await Proxy.UpdateContactModelAsync(Debtor)).Success)
+        End Using
+        Using Proxy As New DebtorProxy
+            Assert.True((Await Proxy.UpdateDebtorModelAsync(New DebtorModel With {.Debtor = Debtor.ContactID, .ContactModel = Debtor})).Success)
+        End Using
+        Return Debtor
+    End Function
+
+    ''' <summary>
     ''' The platform's UI calls (030's PlatformHelper in the program): the messages shown are kept
     ''' (errors also apart), UI work runs at once and questions are answered Yes; any other call
     ''' throws NotSupportedException.
