@@ -31,8 +31,8 @@ Public Class LKExamSessionSubjectViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ByVal [ID] As System.Guid)
-        Dim tmp As LKExamSessionSubjectViewModel = VMLK.Where(Function(x) x.ID = [ID]).FirstOrDefault
-        tmp.LookupChanged("")
+        Dim tmp As LKExamSessionSubjectViewModel = VMLK?.Where(Function(x) x.ID = [ID]).FirstOrDefault
+        tmp?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
@@ -106,7 +106,7 @@ Public Class LKExamSessionSubjectViewModelCollection
                     End If
                     Return Nothing
                 Else
-                    Dim filteredList As IEnumerable(Of LKContactViewModel) = CType(Me.GetFilteredLKList, IEnumerable(Of LKContactViewModel))
+                    Dim filteredList As IEnumerable(Of LKExamSessionSubjectViewModel) = CType(Me.GetFilteredLKList, IEnumerable(Of LKExamSessionSubjectViewModel))
                     If (Not filteredList Is Nothing) Then
                         Return CType(filteredList, IEnumerable(Of LKExamSessionSubjectViewModel))
                     End If
