@@ -72,7 +72,7 @@ Public Class LKExamSessionViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim vmx As LKExamSessionViewModel = Me.VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        vmx.LookupChanged()
+        vmx?.LookupChanged()
 
     End Sub
 
