@@ -14,11 +14,11 @@ Public Class LKExportViewModelCollection
 
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKExportViewModel)
         Get
-            ' A 36-character filter with a dash at position 9 is matched as a prefix of ExportDsc,
+            ' A 36-character filter with a dash at position 9 is matched as a prefix of the ID,
             ' with no archive filter and no take limit.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 'search for a full or part ID match
-                VMFilteredLK = VMLK.Where(Function(x) x.ExportDsc.ToLower.StartsWith(LKFilter.ToLower))
+                VMFilteredLK = VMLK.Where(Function(x) x.ID.ToString.ToLower.StartsWith(LKFilter.ToLower))
                 Exit Property
             End If
 
