@@ -13,10 +13,10 @@ Public Class LKFacultyViewModelCollection
   Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKFacultyViewModel)
     Get
       ' A 36-character filter with a hyphen at position 8 has the shape of GUID text. This
-      ' branch matches it against FacultyDsc only and applies neither the archive filter nor the
+      ' branch matches it against the item ID only and applies neither the archive filter nor the
       ' LookupTakeNo cap.
       If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-        Return VMLK.Where(Function(x) x.FacultyDsc.ToLower().StartsWith(LKFilter.ToLower()))
+        Return VMLK.Where(Function(x) x.ID.ToString().ToLower().StartsWith(LKFilter.ToLower()))
       Else
         Try
           If VMLK Is Nothing Then
