@@ -18,7 +18,7 @@ Public Class LKGenderViewModelCollection
             ' GUID string, and this branch applies neither the archive filter nor the LookupTakeNo
             ' limit.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.GenderDsc.ToLower.StartsWith(LKFilter.ToLower))
+                Return VMLK.Where(Function(x) x.ID.ToString().Equals(LKFilter, StringComparison.OrdinalIgnoreCase))
             Else
                 Try
                     If VMLK Is Nothing = True Then
@@ -71,7 +71,7 @@ Public Class LKGenderViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim LKVM = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault()
-        LKVM.LookupChanged("")
+        If LKVM IsNot Nothing Then LKVM.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
