@@ -19,7 +19,7 @@ Public Class LKGroupEquipmentOrderViewModelCollection
         Dim vm As LKGroupEquipmentOrderViewModel = (From x As LKGroupEquipmentOrderViewModel In VMLK
                                        Where (x.ID = ID)).FirstOrDefault()
 
-        vm.LookupChanged("")
+        If vm IsNot Nothing Then vm.LookupChanged("")
     End Sub
 
     Private m_vmLK As ObservableCollection(Of LKGroupEquipmentOrderViewModel)
@@ -89,12 +89,13 @@ Public Class LKGroupEquipmentOrderViewModelCollection
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKGroupEquipmentOrderViewModel)
         Get
             ' A filter 36 characters long with a hyphen at position 8 has the layout of a
-            ' hyphenated GUID (8 characters, hyphen, and so on). It selects only the item with
-            ' that ID and skips text filtering. The query is deferred, so Guid.Parse runs once
-            ' per item while it is enumerated.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            ' hyphenated GUID (8 characters, hyphen, and so on). When it also parses as a GUID,
+            ' it selects only the item with that ID and skips text filtering. The filter is
+            ' parsed once, before the deferred query is built.
+            Dim FilterID As Guid
+            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, FilterID) Then
                 Return (From t As LKGroupEquipmentOrderViewModel In VMLK
-                        Where (t.ID = Guid.Parse(LKFilter)))
+                        Where (t.ID = FilterID))
             End If
             Try
                 If VMLK Is Nothing Then
@@ -278,10 +279,10 @@ Public Class LKGroupEquipmentOrderViewModel
         Get
             If Bootstrapper.IsDesignMode Then
                 ' Design mode and an unloaded model share this fixed date.
-                Return (CType("01-Jan-2000", Date))
+                Return (New Date(2000, 1, 1))
             End If
             If Me.LKGroupEquipmentOrderModel Is Nothing Then
-                Return (CType("01-Jan-2000", Date))
+                Return (New Date(2000, 1, 1))
             End If
             Return (Me.LKGroupEquipmentOrderModel.OrderDate)
         End Get
