@@ -17,10 +17,11 @@ Public Class LKGroupEquipmentViewModelCollection
     ''' </summary>
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKGroupEquipmentViewModel)
         Get
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then 'search for an ID
-                ' Guid.Parse throws if the filter is not a valid GUID. This branch also skips the
-                ' archive filter and the LookupTakeNo limit.
-                Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
+            Dim filterID As Guid
+            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, filterID) Then 'search for an ID
+                ' This branch skips the archive filter and the LookupTakeNo limit. A filter that is
+                ' not a valid GUID takes the description match below.
+                Return VMLK.Where(Function(x) x.ID = filterID)
             Else
                 Try
                     If VMLK Is Nothing Then Return Nothing
