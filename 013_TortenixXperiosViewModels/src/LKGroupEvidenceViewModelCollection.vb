@@ -9,10 +9,11 @@ Public Class LKGroupEvidenceViewModelCollection
 
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKGroupEvidenceViewModel)
         Get
-            ' A 36-character filter with a dash at position 8 is taken as a GUID and matches
-            ' on ID alone, before the null check and the Try below.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
+            ' A 36-character filter with a dash at position 8 that parses as a GUID matches
+            ' on ID alone once a list is loaded, before the Try below.
+            Dim _filterID As Guid
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, _filterID) Then
+                Return VMLK.Where(Function(x) x.ID = _filterID)
             End If
             Try
                 ' With no list loaded the filtered view is Nothing, not an empty sequence.
