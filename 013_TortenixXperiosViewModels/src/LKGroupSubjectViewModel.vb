@@ -64,7 +64,7 @@ Public Class LKGroupSubjectViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault().LookupChanged("")
+        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
 
     ''' <summary>
