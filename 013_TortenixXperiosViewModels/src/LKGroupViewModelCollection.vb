@@ -11,10 +11,15 @@ Public Class LKGroupViewModelCollection
 
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKGroupViewModel)
         Get
-            ' A 36-character filter with a hyphen at position 8 is taken as GUID text and matches
+            If VMLK Is Nothing Then
+                Return Nothing
+            End If
+
+            ' A 36-character filter with a hyphen at position 8 that parses as a GUID matches
             ' one entry by exact ID instead of by name.
-            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
-                Return Me.VMLK.Where(Function(x) x.ID = Guid.Parse(Me.LKFilter))
+            Dim FilterID As Guid
+            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(Me.LKFilter, FilterID) Then
+                Return Me.VMLK.Where(Function(x) x.ID = FilterID)
             End If
 
             ' "#tag" matches entries whose comma-separated tags contain the text after "#" as a
@@ -77,7 +82,10 @@ Public Class LKGroupViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Me.VMLK.Where(Function(x) x.ID = ID).FirstOrDefault().LookupChanged("")
+        Dim Item As LKGroupViewModel = Me.VMLK.Where(Function(x) x.ID = ID).FirstOrDefault()
+        If Item IsNot Nothing Then
+            Item.LookupChanged("")
+        End If
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
