@@ -28,7 +28,7 @@ Public Class LKInterestSourceViewModelCollection
                 ' A 36-character filter with a hyphen at index 8 is taken as a GUID, so this
                 ' is in effect an exact ID match. The archive and take limits are not applied
                 ' to it.
-                Return VMLK.Where(Function(x) x.ID.ToString.StartsWith(LKFilter))
+                Return VMLK.Where(Function(x) x.ID.ToString.StartsWith(LKFilter, StringComparison.OrdinalIgnoreCase))
             End If
 
             Try
