@@ -19,6 +19,7 @@ Public Class LKIssueKnownViewModelCollection
             ' identifier. It matches on the ID prefix and skips both the archive filter and
             ' the take limit.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+                If VMLK Is Nothing Then Return Nothing
                 Return VMLK.Where(Function(x) x.ID.ToString.ToLower.StartsWith(LKFilter.ToLower))
             Else
                 Try
