@@ -12,11 +12,12 @@ Public Class LKIssueSeverityViewModelCollection
 
     Public ReadOnly Property VMFilteredLK() As IEnumerable(Of LKIssueSeverityViewModel)
         Get
-            ' Text of 36 characters with a dash at index 8 has the shape of a hyphenated GUID and
-            ' is matched against item IDs. In that case archived items are not hidden and the
+            ' Text of 36 characters with a dash at index 8 that parses as a GUID is matched against
+            ' item IDs once a list is loaded. In that case archived items are not hidden and the
             ' LookupTakeNo limit does not apply.
-            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
-                Return Me.VMLK.Where(Function(x) x.ID = Guid.Parse(Me.LKFilter))
+            Dim FilterID As Guid
+            If Me.VMLK IsNot Nothing AndAlso Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(Me.LKFilter, FilterID) Then
+                Return Me.VMLK.Where(Function(x) x.ID = FilterID)
             End If
             Try
                 If Me.VMLK Is Nothing Then Return Nothing
@@ -66,9 +67,9 @@ Public Class LKIssueSeverityViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
-        ' Expects the ID to be present in VMLK.
+        ' An ID that is not present in VMLK is ignored.
         Dim ModifiedItem = Me.VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        ModifiedItem.LookupChanged("")
+        If ModifiedItem IsNot Nothing Then ModifiedItem.LookupChanged("")
     End Sub
 
 
