@@ -13,7 +13,7 @@ Partial Public Class LKIssueTeamViewModelCollection
         Get
             ' A 36-character filter with a dash at index 8 is taken as a pasted team ID. It is
             ' matched on ID without the archive rule or the LookupTakeNo cap.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
             End If
             Try
@@ -77,7 +77,7 @@ Partial Public Class LKIssueTeamViewModelCollection
     ''' </summary>
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim RefreshListPlease = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        RefreshListPlease.LookupChanged("")
+        If RefreshListPlease IsNot Nothing Then RefreshListPlease.LookupChanged("")
     End Sub
 
     ''' <summary>
