@@ -17,7 +17,8 @@ Public Class LKJobRoleViewModelCollection
 
       If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
         'IDs are allowed as filters. Perform ID based filtering (without take restriction)
-        Return VMLK.Where(Function(x) x.ID.ToString.StartsWith(LKFilter))
+        If VMLK Is Nothing Then Return Nothing
+        Return VMLK.Where(Function(x) x.ID.ToString.StartsWith(LKFilter, StringComparison.OrdinalIgnoreCase))
       Else
         Try
           If VMLK Is Nothing Then Return Nothing
