@@ -20,7 +20,8 @@ Public Class LKLanguageViewModelCollection
             ' A 36-character filter with a hyphen at position 9 is treated as GUID-shaped text.
             ' This branch skips the archive filter and the LookupTakeNo cap.
             If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
-                Return Me.VMLK.Where(Function(x) x.LanguageDsc.ToLower.StartsWith(Me.LKFilter.ToLower))
+                If Me.VMLK Is Nothing Then Return Nothing
+                Return Me.VMLK.Where(Function(x) x.ID.ToString.ToLower = Me.LKFilter.ToLower)
             Else
                 Try
                     If Me.VMLK Is Nothing Then Return Nothing
