@@ -56,10 +56,10 @@ Public Class LKLearningDurationViewModelCollection
   Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKLearningDurationViewModel)
     Get
       ' A 36-character filter with a dash at index 8 has the shape of a Guid string. This branch
-      ' still matches by description prefix, but it applies no archive filter and no
+      ' matches by the entry ID text, but it applies no archive filter and no
       ' LookupTakeNo limit.
       If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-        Return (From x In VMLK Where x.LearningDurationDsc.ToLower.StartsWith(LKFilter.ToLower))
+        Return If(VMLK Is Nothing, Nothing, (From x In VMLK Where x.ID.ToString.Equals(LKFilter, StringComparison.OrdinalIgnoreCase)))
       Else
         ' The queries are lazy, so this Try only covers building them. Exceptions raised later,
         ' while the caller enumerates, are not caught here.
@@ -111,14 +111,14 @@ Public Class LKLearningDurationViewModelCollection
   ''' <remarks>Return nothing if no list exist!.</remarks>
   Public Overrides Function GetFilteredLKList() As IEnumerable(Of LKBaseViewModel)
     If XperiosViewModel.IncludeArchive Then
-      ' Take runs before OrderBy, so the first LookupTakeNo matches in collection order are kept
-      ' and then sorted. With LookupTakeNo = 2 and matches at positions 5, 1, 3 in that order,
-      ' the result is 1, 5.
-      Dim FilterTake As IEnumerable(Of LKLearningDurationViewModel) = (From x In VMLK Where x.LearningDurationDsc.ToLower.StartsWith(LKFilter.ToLower) Take XperiosViewModel.LookupTakeNo)
-      Return FilterTake.OrderBy(Function(x) x.Position).ThenBy(Function(y) y.LearningDurationDsc)
+      ' OrderBy runs before Take, so the matches are sorted and then the first LookupTakeNo are
+      ' kept. With LookupTakeNo = 2 and matches at positions 5, 1, 3 in that order,
+      ' the result is 1, 3.
+      Dim FilterTake As IEnumerable(Of LKLearningDurationViewModel) = (From x In VMLK Where x.LearningDurationDsc.ToLower.StartsWith(LKFilter.ToLower))
+      Return FilterTake.OrderBy(Function(x) x.Position).ThenBy(Function(y) y.LearningDurationDsc).Take(XperiosViewModel.LookupTakeNo)
     Else
-      Dim FilterTake As IEnumerable(Of LKLearningDurationViewModel) = (From x In VMLK Where x.LearningDurationDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive Take XperiosViewModel.LookupTakeNo)
-      Return FilterTake.OrderBy(Function(x) x.Position).ThenBy(Function(y) y.LearningDurationDsc)
+      Dim FilterTake As IEnumerable(Of LKLearningDurationViewModel) = (From x In VMLK Where x.LearningDurationDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive)
+      Return FilterTake.OrderBy(Function(x) x.Position).ThenBy(Function(y) y.LearningDurationDsc).Take(XperiosViewModel.LookupTakeNo)
     End If
   End Function
 
