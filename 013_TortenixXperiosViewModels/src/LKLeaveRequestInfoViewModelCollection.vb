@@ -21,10 +21,11 @@ Public Class LKLeaveRequestInfoViewModelCollection
 
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKLeaveRequestInfoViewModel)
         Get
-            ' A 36-character filter with "-" at position 9 is read as a GUID, so it matches
+            ' A 36-character filter with "-" at position 9 that parses as a GUID matches
             ' one entry by exact ID, with no archive filter and no cap on count.
-            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
-                Return Me.VMLK.Where(Function(x) x.LKLeaveRequestInfoModel.LeaveRequestInfoID = New Guid(Me.LKFilter))
+            Dim FilterID As Guid
+            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(Me.LKFilter, FilterID) Then
+                Return Me.VMLK.Where(Function(x) x.LKLeaveRequestInfoModel.LeaveRequestInfoID = FilterID)
             Else
                 Try
                     If Me.VMLK Is Nothing Then Return Nothing
