@@ -69,8 +69,9 @@ Public Class LKLeaveRequestViewModelCollection
 
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If Me.VMLK Is Nothing Then Exit Sub
         Dim LeaveRequestItem = Me.VMLK.Where(Function(x) x.ID = ID).FirstOrDefault()
-        LeaveRequestItem.LookupChanged("")
+        If LeaveRequestItem IsNot Nothing Then LeaveRequestItem.LookupChanged("")
     End Sub
 
 
