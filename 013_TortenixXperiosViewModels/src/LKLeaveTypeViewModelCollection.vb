@@ -13,7 +13,7 @@ Public Class LKLeaveTypeViewModelCollection
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKLeaveTypeViewModel)
         Get
             ' just a quick hack to allow lookup by ID if passed a guid, a bit of a hack but 5 minute fix for now
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 ' A 36-character filter with a dash at position 9 is taken as a GUID string and
                 ' matched exactly against each ID's text. This path returns archived entries too
                 ' and ignores LookupTakeNo.
