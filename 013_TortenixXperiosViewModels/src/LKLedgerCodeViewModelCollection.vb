@@ -42,7 +42,7 @@ Public Class LKLedgerCodeViewModelCollection
 #Region "Refresh"
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
     Dim model = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault()
-    model.LookupChanged("")
+    If model IsNot Nothing Then model.LookupChanged("")
   End Sub
 #End Region
 
@@ -54,10 +54,12 @@ Public Class LKLedgerCodeViewModelCollection
   Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKLedgerCodeViewModel)
     Get
       Dim list As IEnumerable(Of LKLedgerCodeViewModel)
-      ' A 36-character filter with a hyphen at position 8 is read as a GUID in text form and
+      Dim filterId As Guid
+      ' A 36-character filter with a hyphen at position 8 that parses as a GUID in text form is
       ' matched by ID. This path applies neither the archive filter nor the LookupTakeNo limit.
-      If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-        list = VMLK.Where(Function(x) x.ID = New Guid(LKFilter))
+      If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, filterId) Then
+        If VMLK Is Nothing Then Return Nothing
+        list = VMLK.Where(Function(x) x.ID = filterId)
       Else
         Try
           'Return only items that start with the Filter
