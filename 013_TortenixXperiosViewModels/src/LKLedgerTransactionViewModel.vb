@@ -72,9 +72,9 @@ Public MustInherit Class LKLedgerTransactionViewModel
             If Bootstrapper.IsDesignMode Then
                 ' The same placeholder date serves design mode and a missing model, so the date
                 ' stays visible in both.
-                Return CDate("01-Jan-2000")
+                Return New Date(2000, 1, 1)
             End If
-            If LKLedgerTransactionModel Is Nothing Then Return CDate("01-Jan-2000")
+            If LKLedgerTransactionModel Is Nothing Then Return New Date(2000, 1, 1)
             Return LKLedgerTransactionModel.TransDate
         End Get
     End Property
