@@ -16,12 +16,12 @@ Public Class LKLibraryItemViewModelCollection
     ''' </summary>
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKLibraryItemViewModel)
         Get
-            ' A 36-character filter with a dash at index 8 is taken as an item ID. The Guid is
-            ' built inside the predicate, so it is parsed per item during enumeration and outside
-            ' the Try below. This branch and the tag branch apply neither the archive rule nor the
-            ' LookupTakeNo cap.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.ID = New Guid(LKFilter))
+            ' A 36-character filter with a dash at index 8 that parses as a Guid is taken as an
+            ' item ID. It is parsed once, before the query is built. This branch and the tag
+            ' branch apply neither the archive rule nor the LookupTakeNo cap.
+            Dim lkId As Guid
+            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, lkId) Then
+                Return VMLK.Where(Function(x) x.ID = lkId)
             ElseIf LKFilter.StartsWith("#") Then
                 ' "#Red" matches an item whose Tags are "blue,red": the comparison is lower-case
                 ' and whole-tag. Tags are not trimmed after the split, so "blue, red" yields "
@@ -310,9 +310,9 @@ Public Class LKLibraryItemViewModelCollection
     ''' <summary>
     ''' Preloads an instance of the lookup list if needed (not loaded and ShowAsNewBut)
     ''' </summary>
-    Public Overrides Function InitialLoadLookupItemsAsync() As Task(Of ServerReplyContext)
+    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of ServerReplyContext)
 
-        Dim il = MyBase.InitialLoadLookupItemsAsync
+        Dim il = Await MyBase.InitialLoadLookupItemsAsync
 
         For Each item In VMLK
             ' Library entries have an empty key, and the name is the value. The Exists checks keep
@@ -331,11 +331,11 @@ Public Class LKLibraryItemViewModelCollection
     End Function
 
     Public Overrides Sub ShowFilterChanged()
-        RaisePropertyChanged("vmFilteredLK")
+        RaisePropertyChanged("VMFilteredLK")
     End Sub
     Public Overrides Sub FilterChanged()
         RefreshFilters()
-        RaisePropertyChanged("vmFilteredLK")
+        RaisePropertyChanged("VMFilteredLK")
     End Sub
 
     Public Overrides Function GetFilteredLKList() As IEnumerable(Of LKBaseViewModel)
