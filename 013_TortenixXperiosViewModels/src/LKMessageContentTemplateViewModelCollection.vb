@@ -117,7 +117,7 @@ Public Class LKMessageContentTemplateViewModelCollection
             ' A category change invalidates the filtered list, so the current pick resets to its
             ' first item.
             m_SelectedMessageContentCategory = value
-            RaisePropertyChanged("vmFilteredLK")
+            RaisePropertyChanged("VMFilteredLK")
             RaisePropertyChanged("SelectedMessageContentCategory")
             If VMFilteredLK IsNot Nothing Then
                 Me.CurrentLKModel = VMFilteredLK.FirstOrDefault
@@ -149,7 +149,9 @@ Public Class LKMessageContentTemplateViewModelCollection
             If ChangePropertyValue(m_ServiceTypeCategory, value) Then
                 RaisePropertyChanged("ServiceTypeCategory")
                 RefreshLookupList()
-                Me.CurrentLKModel = VMFilteredLK.FirstOrDefault
+                If VMFilteredLK IsNot Nothing Then
+                    Me.CurrentLKModel = VMFilteredLK.FirstOrDefault
+                End If
             End If
         End Set
     End Property
