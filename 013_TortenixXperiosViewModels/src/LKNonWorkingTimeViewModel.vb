@@ -190,7 +190,7 @@ Public Class LKNonWorkingTimeViewModel
     Public ReadOnly Property FromDate As Date Implements ILKNonWorkingTimeViewModel.FromDate
         Get
             ' A fixed date stands in before a model is loaded.
-            If Bootstrapper.IsDesignMode OrElse LKNonWorkingTimeModel Is Nothing Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode OrElse LKNonWorkingTimeModel Is Nothing Then Return New Date(2000, 1, 1)
             Return LKNonWorkingTimeModel.FromDate
         End Get
     End Property
@@ -243,7 +243,7 @@ Public Class LKNonWorkingTimeViewModel
     Public ReadOnly Property ToDate As Date Implements ILKNonWorkingTimeViewModel.ToDate
         Get
             ' Same placeholder as FromDate, so both dates read 1 Jan 2000 with no model.
-            If Bootstrapper.IsDesignMode OrElse LKNonWorkingTimeModel Is Nothing Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode OrElse LKNonWorkingTimeModel Is Nothing Then Return New Date(2000, 1, 1)
             Return LKNonWorkingTimeModel.ToDate
         End Get
     End Property
