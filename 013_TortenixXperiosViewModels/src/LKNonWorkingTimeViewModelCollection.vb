@@ -18,7 +18,7 @@ Public Class LKNonWorkingTimeViewModelCollection
             ' A 36-character filter with a dash at index 8 is treated as a Guid in 8-4-4-4-12 form
             ' and matched by ID against expanded entries only. Guid.ToString gives lowercase, so
             ' an uppercase filter matches nothing.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 Return VMLK.Where(Function(x) x.LKNonWorkingTimeModel.ID.ToString = LKFilter AndAlso x.ShowItem)
 
             End If
