@@ -14,7 +14,7 @@ Public Class LKNoteOfInterestAreaViewModelCollection
             ' and the take cap.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 ' We filter by guid
-                Return Me.VMLK.Where(Function(x) x.NoteOfInterestDsc.ToLower.StartsWith(LKFilter.ToLower))
+                Return Me.VMLK.Where(Function(x) x.ID.ToString.Equals(LKFilter, StringComparison.OrdinalIgnoreCase))
             End If
 
             Try
@@ -70,7 +70,7 @@ Public Class LKNoteOfInterestAreaViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim vmMod = Me.VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        vmMod.LookupChanged("")
+        If vmMod IsNot Nothing Then vmMod.LookupChanged("")
     End Sub
 
 
