@@ -10,10 +10,10 @@ Public Class LKNoteOfInterestViewModelCollection
     Public ReadOnly Property VMFilteredLK() As IEnumerable(Of LKNoteOfInterestViewModel)
         Get
             ' A 36-character filter with "-" at index 8 is treated as GUID text and matched
-            ' against item IDs. Guid.Parse throws on other malformed input, and this check runs
-            ' before the Try.
-            If ((Me.LKFilter.Length = 36) AndAlso (Me.LKFilter.Substring(8, 1) = "-")) Then
-                Dim lkguid As Guid = Guid.Parse(Me.LKFilter)
+            ' against item IDs. Input that does not parse as a GUID falls through to the
+            ' normal filter below.
+            Dim lkguid As Guid
+            If ((Me.LKFilter.Length = 36) AndAlso (Me.LKFilter.Substring(8, 1) = "-") AndAlso Guid.TryParse(Me.LKFilter, lkguid)) Then
                 Dim vmItem = (From item In Me.VMLK Where item.ID = lkguid)
                 Return vmItem
             End If
