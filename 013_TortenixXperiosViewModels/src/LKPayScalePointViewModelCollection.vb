@@ -11,7 +11,7 @@ Public Class LKPayScalePointViewModelCollection : Inherits LKBaseViewModelCollec
             ' A 36-character filter with a hyphen at index 8 is taken as a record identifier
             ' in GUID text form. It returns every non-archived item instead of matching typed
             ' text.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 Return VMLK.Where(Function(pcm) pcm.Archive = False)
             End If
             Try
@@ -51,7 +51,7 @@ Public Class LKPayScalePointViewModelCollection : Inherits LKBaseViewModelCollec
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim lkItem As LKPayScalePointViewModel = VMLK.Where(Function(l) l.ID = ID).FirstOrDefault()
-        lkItem.LookupChanged("")
+        If lkItem IsNot Nothing Then lkItem.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
