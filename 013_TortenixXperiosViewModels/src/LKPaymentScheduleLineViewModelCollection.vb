@@ -40,7 +40,7 @@ Public Class LKPaymentScheduleLineViewModelCollection
                     ' assigns VMLK and raises the change.
                     Return Nothing
                 End If
-                Dim l As IEnumerable(Of LKContactViewModel) = Me.GetFilteredLKList()
+                Dim l As IEnumerable(Of LKPaymentScheduleLineViewModel) = Me.GetFilteredLKList()
                 If l IsNot Nothing Then Return l
                 If (XperiosViewModel.IncludeArchive) Then
                     Return Me.VMLK.Take(XperiosViewModel.LookupTakeNo)
@@ -118,6 +118,7 @@ Public Class LKPaymentScheduleLineViewModelCollection
     ''' <param name="ID"></param>
     ''' <remarks>It refreshes the list entry of the modified record.</remarks>
     Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
+        If Me.VMLK Is Nothing Then Return
         Dim l_x As LKPaymentScheduleLineViewModel = Me.VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
         If l_x IsNot Nothing Then l_x.LookupChanged("")
     End Sub
