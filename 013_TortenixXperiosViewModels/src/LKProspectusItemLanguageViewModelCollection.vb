@@ -67,7 +67,7 @@ Public Class LKProspectusItemLanguageViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(pct) pct.LKProspectusItemLanguageModel.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK.Where(Function(pct) pct.LKProspectusItemLanguageModel.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "") As Task(Of ServerReplyContext)
