@@ -15,6 +15,7 @@ Public Class LKProspectusItemViewModelCollection : Inherits LKBaseViewModelColle
     Public ReadOnly Property VMFilteredLK() As IEnumerable(Of LKProspectusItemViewModel)
         Get
             Dim result As IEnumerable(Of LKProspectusItemViewModel) = Nothing
+            If VMLK Is Nothing Then Return Nothing
 
             ' A 36-character filter with a hyphen at position 8 is taken as a record
             ' identifier in text form and matched exactly against LookupGuid, bypassing text
@@ -82,7 +83,7 @@ Public Class LKProspectusItemViewModelCollection : Inherits LKBaseViewModelColle
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim vm = (From l In VMLK Where l.ID = ID).FirstOrDefault
 
-        vm.LookupChanged("")
+        If vm IsNot Nothing Then vm.LookupChanged("")
 
     End Sub
 #End Region
