@@ -19,10 +19,11 @@ Public Class LKProspectusViewModelCollection
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKProspectusViewModel)
         Get
             ' A 36-character filter with a dash at index 8 has the layout of a GUID string. This
-            ' branch still prefix-matches the description, but skips the archive filter and the
+            ' branch matches the entry ID, but skips the archive filter and the
             ' LookupTakeNo limit.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return (From x In VMLK Where x.ProspectusDsc.ToLower.StartsWith(LKFilter.ToLower))
+                If VMLK Is Nothing Then Return Nothing
+                Return (From x In VMLK Where x.ID.ToString.ToLower = LKFilter.ToLower)
             Else
                 ' Any exception ends filtering with Nothing rather than a partial list, so
                 ' bindings must cope with Nothing.
@@ -72,8 +73,9 @@ Public Class LKProspectusViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If VMLK Is Nothing Then Return
         Dim ModifiedItem = (From x In VMLK Where x.ID = ID).FirstOrDefault()
-        ModifiedItem.LookupChanged("")
+        If ModifiedItem IsNot Nothing Then ModifiedItem.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
