@@ -35,7 +35,7 @@ Public Class LKPupilSchoolViewModelCollection
                     Return Nothing
                 End If
 
-                Dim L2 As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim L2 As IEnumerable(Of LKPupilSchoolViewModel) = GetFilteredLKList()
                 ' A non-Nothing list from GetFilteredLKList is returned as is, without the archive
                 ' rule or the length cap.
                 If L2 IsNot Nothing Then Return L2
@@ -78,7 +78,7 @@ Public Class LKPupilSchoolViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim LKToChange As LKPupilSchoolViewModel = Me.VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        LKToChange.LookupChanged("")
+        If LKToChange IsNot Nothing Then LKToChange.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
