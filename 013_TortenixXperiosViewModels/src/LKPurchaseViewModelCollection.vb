@@ -18,6 +18,10 @@ Public Class LKPurchaseViewModelCollection : Inherits LKBaseViewModelCollection
 
             Dim RetreivedList As IEnumerable(Of LKPurchaseViewModel)
 
+            If VMLK Is Nothing Then
+                Return Nothing
+            End If
+
             ' A 36-character filter with "-" at index 8 is taken as a GUID in its hyphenated form
             ' and matched against each record ID, ignoring case.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
@@ -101,7 +105,7 @@ Public Class LKPurchaseViewModelCollection : Inherits LKBaseViewModelCollection
 
         Dim o = (From x In VMLK Where x.ID = ID).FirstOrDefault
 
-        o.LookupChanged("")
+        If o IsNot Nothing Then o.LookupChanged("")
 
     End Sub
 
