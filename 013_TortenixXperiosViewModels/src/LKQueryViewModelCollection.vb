@@ -148,7 +148,7 @@ Public Class LKQueryViewModelCollection
 
     Public ReadOnly Property ShowCarousel As Boolean
         Get
-            If VMFilteredLK.Count < 2 Then
+            If VMFilteredLK Is Nothing OrElse VMFilteredLK.Count < 2 Then
                 Return False
             Else
                 Return True
@@ -159,7 +159,7 @@ Public Class LKQueryViewModelCollection
     Public ReadOnly Property ShowCentreOverride As Boolean
         Get
             ' With exactly 2 items both the carousel and the centre override are on.
-            If VMFilteredLK.Count < 3 Then
+            If VMFilteredLK Is Nothing OrElse VMFilteredLK.Count < 3 Then
                 Return True
             Else
                 Return False
@@ -178,11 +178,11 @@ Public Class LKQueryViewModelCollection
             Return Nothing
         End If
         Dim TagList As IEnumerable(Of LKQueryViewModel)
-        If LKFilterTag <> "" Then
+        If Trim(Replace(LKFilterTag, ",", " ")) <> "" Then
             Dim FoundList As New List(Of LKQueryViewModel)
-            ' Filter words are split on commas and spaces. Two separators in a row give an empty
-            ' word, which every item contains, so "a  b" matches the whole list.
-            For Each Tag As String In LKFilterTag.ToLower.Replace(",", " ").Split(" ")
+            ' Filter words are split on commas and spaces. Empty words from repeated or trailing
+            ' separators are dropped, and a filter of separators alone filters nothing.
+            For Each Tag As String In LKFilterTag.ToLower.Replace(",", " ").Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
                 ' Items are OR'd across words and kept in first-found order without duplicates.
                 ' The ID is compared without hyphens here, but with hyphens in the LKFilter step
                 ' below.
@@ -226,10 +226,15 @@ Public Class LKQueryViewModelCollection
                 ' This debounces typing. Each change replaces the pending timer, and the tag
                 ' filter is applied 250 ms after the last keystroke. The callback stops its own
                 ' timer, so it fires once, on a thread-pool thread.
-                FilterTagTimer = New Threading.Timer(Sub()
-                                                         FilterTagTimer.Change(-1, -1)
-                                                         LKFilterTag = value
-                                                     End Sub, Nothing, 250, 250)
+                Dim ThisTimer As Threading.Timer = Nothing
+                ThisTimer = New Threading.Timer(Sub()
+                                                    Try
+                                                        ThisTimer?.Change(-1, -1)
+                                                    Catch ex As ObjectDisposedException
+                                                    End Try
+                                                    LKFilterTag = value
+                                                End Sub, Nothing, 250, 250)
+                FilterTagTimer = ThisTimer
             End If
         End Set
     End Property
@@ -367,7 +372,9 @@ Public Class LKQueryViewModelCollection
         If Index = -1 Then
             ' With an empty LKFilter every item matches, so this picks the first filtered item.
             Await SetCurrentLKViewModelAsync(
-                    VMFilteredLK.Where(Function(x) x.ID.ToString.ToLower.Replace("-", "").Contains(LKFilter.ToLower) OrElse
+                    VMFilteredLK.Where(Function(x) (LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-") OrElse
+                               LKFilter.StartsWith("#") OrElse
+                               x.ID.ToString.ToLower.Replace("-", "").Contains(LKFilter.ToLower) OrElse
                                x.QueryDsc.ToLower.Contains(LKFilter.ToLower))?.FirstOrDefault)
         Else
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))
