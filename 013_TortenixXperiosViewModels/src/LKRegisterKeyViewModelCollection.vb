@@ -21,6 +21,7 @@ Public Class LKRegisterKeyViewModelCollection
             ' layout (8-4-4-4-12). This branch skips both the archive check and the
             ' LookupTakeNo cap.
             If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
+                If Me.VMLK Is Nothing Then Return Nothing
                 ' ToLower uses the current culture on both sides, so matching ignores case.
                 Return VMLK.Where(Function(x) x.RegisterKeyDsc.ToLower.StartsWith(LKFilter.ToLower))
             Else
