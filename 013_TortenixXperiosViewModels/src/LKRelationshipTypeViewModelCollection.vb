@@ -81,7 +81,8 @@ Public Class LKRelationshipTypeViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
-        VMLK.Where(Function(x) (x.ID = ID)).FirstOrDefault.LookupChanged("")
+        Dim myItem As LKRelationshipTypeViewModel = VMLK.Where(Function(x) (x.ID = ID)).FirstOrDefault
+        If myItem IsNot Nothing Then myItem.LookupChanged("")
     End Sub
 
     Public Overrides Function GetFilteredLKList() As IEnumerable(Of LKBaseViewModel)
