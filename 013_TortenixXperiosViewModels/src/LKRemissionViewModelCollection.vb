@@ -67,7 +67,7 @@ Public Class LKRemissionViewModelCollection : Inherits LKBaseViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim oVM As LKRemissionViewModel = (From vm In VMLK Where vm.LKRemissionModel.ID = ID).FirstOrDefault
-        oVM.LookupChanged("")
+        If oVM IsNot Nothing Then oVM.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
