@@ -23,7 +23,7 @@ Public Class LKRepairerViewModelCollection
                     Return FilteredLK.Where(Function(x) Not x.LKRepairerModel.Archive).Take(XperiosViewModel.LookupTakeNo)
                 Else
                     If XperiosViewModel.IncludeArchive Then Return VMLK.Where(Function(x) x.ContactName.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
-                    Return VMLK.Where(Function(x) x.ContactName.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
+                    Return VMLK.Where(Function(x) Not x.LKRepairerModel.Archive AndAlso x.ContactName.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                 End If
             Catch ex As Exception
                 Return Nothing
@@ -51,9 +51,9 @@ Public Class LKRepairerViewModelCollection
     Private Sub ListChanged(sender As Object, e As EventArgs)
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        ' ID must exist in VMLK.
+        ' An ID not found in VMLK is ignored.
         Dim FirstVmLK As LKRepairerViewModel = VMLK.Where(Function(x) x.LKRepairerModel.ID = ID).FirstOrDefault
-        FirstVmLK.LookupChanged("")
+        FirstVmLK?.LookupChanged("")
     End Sub
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
         Dim LKListResponse = Await New RepairerProxy().RepairerLookupAsync(Predicate)
