@@ -18,9 +18,9 @@ Public Class LKReportCommentViewModelCollection
     Get
       Try
         ' A 36-character filter with a hyphen at index 8 is treated as a GUID string and matched
-        ' exactly against item IDs, skipping the normal filter.
+        ' against item IDs, ignoring case, skipping the normal filter.
         If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-          Return VMLK.Where(Function(vm) vm.ID.ToString = LKFilter)
+          Return VMLK.Where(Function(vm) String.Equals(vm.ID.ToString, LKFilter, StringComparison.OrdinalIgnoreCase))
         End If
         If VMLK Is Nothing Then Return Nothing
         Dim _itms As IEnumerable(Of LKReportCommentViewModel) = GetFilteredLKList()
@@ -56,7 +56,8 @@ Public Class LKReportCommentViewModelCollection
   End Sub
 
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
-    VMLK.Where(Function(vm) vm.ID = ID).FirstOrDefault.LookupChanged("")
+    Dim _vm As LKReportCommentViewModel = VMLK.Where(Function(vm) vm.ID = ID).FirstOrDefault
+    If _vm IsNot Nothing Then _vm.LookupChanged("")
   End Sub
 
   Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
