@@ -10,9 +10,9 @@ Public Class LKReportDisciplineCommentViewModelCollection
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKReportDisciplineCommentViewModel)
         Get
             ' A 36-character filter with a dash at position 8 is taken as an ID, and it matches
-            ' only text that equals ID.ToString() exactly: the lowercase hyphenated form. This
-            ' check runs before the Nothing check on VMLK.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            ' only text that equals ID.ToString() exactly: the lowercase hyphenated form. An
+            ' unloaded VMLK gives Nothing below.
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 Return VMLK.Where(Function(M) M.ID.ToString = LKFilter)
             End If
             ' Any exception while filtering gives Nothing rather than an error.
@@ -51,7 +51,7 @@ Public Class LKReportDisciplineCommentViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim l_ExistingVMItem As LKReportDisciplineCommentViewModel = (From l_LK In VMLK Where l_LK.ID = ID).FirstOrDefault()
-        l_ExistingVMItem.LookupChanged("")
+        If l_ExistingVMItem IsNot Nothing Then l_ExistingVMItem.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
