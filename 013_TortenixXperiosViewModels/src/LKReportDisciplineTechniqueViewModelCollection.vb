@@ -69,7 +69,7 @@ Public Class LKReportDisciplineTechniqueViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(l) l.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK.Where(Function(l) l.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
