@@ -11,10 +11,10 @@ Public Class LKReportDisciplineViewModelCollection
     Public ReadOnly Property VMFilteredLK() As IEnumerable(Of LKReportDisciplineViewModel)
         Get
             ' The test only checks the shape of a GUID (36 characters, dash at index 8). This
-            ' branch matches by description prefix and applies neither the archive rule nor
+            ' branch matches by record ID and applies neither the archive rule nor
             ' the LookupTakeNo cap.
             If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then 'If we have a guid, we are need to change the query that fetches the data
-                Return Me.VMLK.Where(Function(x) x.DisciplineDsc.ToLower.StartsWith(Me.LKFilter.ToLower))
+                Return Me.VMLK.Where(Function(x) x.ID.ToString().ToLower = Me.LKFilter.ToLower)
             Else
 
                 ' Where and Take are deferred, so this Try covers building the query. Errors
@@ -77,7 +77,7 @@ Public Class LKReportDisciplineViewModelCollection
 
         Dim dataToChange As LKReportDisciplineViewModel = Me.VMLK.
             Where(Function(x) x.ID = ID).FirstOrDefault()
-        dataToChange.LookupChanged("")
+        dataToChange?.LookupChanged("")
     End Sub
 
 #Region "LK and templates"
