@@ -19,6 +19,7 @@ Public Class LKReportLevelViewModelCollection
             ' A 36-character filter with a hyphen at index 8 has the shape of a Guid in its
             ' default "D" format, so it is matched exactly against item IDs. This branch
             ' ignores the archive setting and the take limit.
+            If VMLK Is Nothing Then Return Nothing
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 Return VMLK.Where(Function(x) x.ID.ToString = LKFilter)
             End If
@@ -65,7 +66,8 @@ Public Class LKReportLevelViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+        Dim vmItem As LKReportLevelViewModel = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
+        If vmItem IsNot Nothing Then vmItem.LookupChanged("")
     End Sub
 
     ''' <summary>
