@@ -11,7 +11,7 @@ Public Class LKReportPeriodViewModelCollection
             ' A 36-character filter with a hyphen at position 8 is treated as a GUID and
             ' matched exactly against ReportPeriodID.ToString, which gives lowercase hex, so
             ' only the lowercase form matches.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 'this is guid - search by ID
                 Return From x In VMLK Where x.ID.ToString = LKFilter
             Else
@@ -75,7 +75,9 @@ Public Class LKReportPeriodViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim item As LKReportPeriodViewModel = (From x In VMLK Where x.ID = ID).FirstOrDefault
 
-        item.LookupChanged("")
+        If item IsNot Nothing Then
+            item.LookupChanged("")
+        End If
 
     End Sub
 
@@ -116,7 +118,8 @@ Public Class LKReportPeriodViewModelCollection
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
 
         If Index = -1 Then
-            Await SetCurrentLKViewModelAsync((From x In VMFilteredLK).FirstOrDefault)
+            Dim filtered As IEnumerable(Of LKReportPeriodViewModel) = VMFilteredLK
+            Await SetCurrentLKViewModelAsync(If(filtered Is Nothing, Nothing, filtered.FirstOrDefault))
         Else
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))
         End If
