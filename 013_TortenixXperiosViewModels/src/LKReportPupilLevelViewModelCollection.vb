@@ -17,11 +17,12 @@ Public Class LKReportPupilLevelViewModelCollection
                     If GettingData Then
                         Return Nothing
                     Else
+                        GettingData = True
                         Task.Run(AddressOf LoadData)
                         Return Nothing
                     End If
                 End If
-                Dim TempLK As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim TempLK As IEnumerable(Of LKReportPupilLevelViewModel) = GetFilteredLKList()
                 If TempLK IsNot Nothing Then
                     Return TempLK
                 End If
@@ -58,8 +59,8 @@ Public Class LKReportPupilLevelViewModelCollection
 
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim ModifiedItem = VMLK.Where(Function(x) x.LKReportPupilLevelModel.ID = ID).FirstOrDefault
-        ModifiedItem.LookupChanged("")
+        Dim ModifiedItem = VMLK?.Where(Function(x) x.LKReportPupilLevelModel.ID = ID).FirstOrDefault
+        ModifiedItem?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
@@ -72,6 +73,7 @@ Public Class LKReportPupilLevelViewModelCollection
         ' exactly. Doubling single quotes keeps the value inside the SQL string literal.
         If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
             Await LoadLookupItemsAsync("ReportPupilLevel = '" & LKFilter.Replace("'", "''").ToLower & "'")
+            GettingData = False
             Return
         End If
         If Not Await LoadLargeTableLKRecordsAsync() Then
