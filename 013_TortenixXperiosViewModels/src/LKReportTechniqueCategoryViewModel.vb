@@ -14,10 +14,11 @@ Public Class LKReportTechniqueCategoryViewModelCollection
     Public ReadOnly Property VMFilteredLK() As IEnumerable(Of LKReportTechniqueCategoryViewModel)
         Get
             ' A filter of 36 characters with a hyphen at index 8 is taken as GUID text. This
-            ' branch matches by CategoryDsc prefix only: it skips the archive filter, the
+            ' branch matches by ID only: it skips the archive filter, the
             ' LookupTakeNo limit and the Try block.
             If (LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-") Then 'daca e id
-                Return VMLK.Where(Function(x) (x.CategoryDsc.ToLower.StartsWith(LKFilter.ToLower)))
+                If VMLK Is Nothing Then Return Nothing
+                Return VMLK.Where(Function(x) (x.ID.ToString().Equals(LKFilter, StringComparison.OrdinalIgnoreCase)))
             Else
                 Try
                     If VMLK Is Nothing Then
