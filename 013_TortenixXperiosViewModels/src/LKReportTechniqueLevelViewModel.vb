@@ -50,8 +50,9 @@ Public Class LKReportTechniqueLevelViewModelCollection
         Get
             ' A 36-character filter with a hyphen at index 8 is read as a hyphenated record ID and
             ' matched exactly, skipping the normal text filter.
-            If (Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-") Then
-                Return Me.VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
+            Dim filterID As Guid
+            If (Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" AndAlso Me.VMLK IsNot Nothing AndAlso Guid.TryParse(Me.LKFilter, filterID)) Then
+                Return Me.VMLK.Where(Function(x) x.ID = filterID)
             End If
 
             Try
@@ -95,7 +96,9 @@ Public Class LKReportTechniqueLevelViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+        If (VMLK Is Nothing) Then Return
+        Dim item As LKReportTechniqueLevelViewModel = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
+        If (item IsNot Nothing) Then item.LookupChanged("")
 
     End Sub
 
