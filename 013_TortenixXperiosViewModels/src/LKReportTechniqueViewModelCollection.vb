@@ -14,7 +14,7 @@ Public Class LKReportTechniqueViewModelCollection
                 'We have a Guid to search on
                 'Total Filter - Return ALL
 
-                Return VMLK.Where(Function(x) x.TechniqueDsc.ToLower.StartsWith(LKFilter.ToLower))
+                Return VMLK.Where(Function(x) x.ID.ToString.ToLower = LKFilter.ToLower)
             Else
                 ' Any exception while filtering returns Nothing rather than propagating, so
                 ' consumers of VMFilteredLK must accept Nothing.
@@ -40,7 +40,7 @@ Public Class LKReportTechniqueViewModelCollection
                             ' TechniqueDsc.
                             Return VMLK.Where(Function(x) x.TechniqueDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            Return VMLK.Where(Function(x) x.TechniqueDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
+                            Return VMLK.Where(Function(x) x.Archive = False AndAlso x.TechniqueDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     End If
                 Catch ex As Exception
