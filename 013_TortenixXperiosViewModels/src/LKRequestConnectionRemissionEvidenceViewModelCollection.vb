@@ -17,7 +17,7 @@ Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKRequestConnectionRemis
 Get
 ' A 36-character filter with a hyphen at index 8 is taken as a GUID in text form and matches by ID
 ' only, bypassing the normal filter.
-If LKFilter.Length = 36 AndAlso LKFilter.Substring(8,1) = "-" Then
+If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8,1) = "-" Then
 Return VMLK.Where(Function(c) c.ID.ToString = LKFilter)
 End If
 Try
@@ -51,7 +51,7 @@ End Sub
 
 Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
-VMLK.Where(Function(x) x.ID = ID).FirstOrDefault().LookupChanged("")
+VMLK.Where(Function(x) x.ID = ID).FirstOrDefault()?.LookupChanged("")
 
 End Sub
 
