@@ -13,6 +13,7 @@ Public Class LKRequestConnectionViewModelCollection
     Get
       ' A 36-character filter with a dash at index 8 is treated as a full identifier. It matches
       ' ObjectID by prefix, ignoring case, and skips the archive and size limits.
+      If VMLK Is Nothing Then Return Nothing
       If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
         Return VMLK.Where(Function(x) x.ID.ToString.ToLower.StartsWith(LKFilter.ToLower))
       Else
@@ -64,7 +65,7 @@ Public Class LKRequestConnectionViewModelCollection
 
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
     Dim Item As LKRequestConnectionViewModel = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault()
-    Item.LookupChanged("")
+    If Item IsNot Nothing Then Item.LookupChanged("")
   End Sub
 
   Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
