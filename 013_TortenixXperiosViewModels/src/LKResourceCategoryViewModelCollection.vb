@@ -74,7 +74,7 @@ Public Class LKResourceCategoryViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim Item = (From x In VMLK Where x.ID = ID).FirstOrDefault
-        Item.LookupChanged("")
+        If Item IsNot Nothing Then Item.LookupChanged("")
     End Sub
 
 #End Region
