@@ -12,7 +12,7 @@ Public Class LKResourceLocationViewModelCollection
       '*
       '* Check if Filter Value is an ID
       '*
-      If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+      If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
         ' Text of 36 characters with a dash at index 8 is treated as a Guid (the 8-4-4-4-12
         ' form). It matches one ID, ignoring case, and neither the archive rule nor LookupTakeNo
         ' applies.
@@ -72,7 +72,7 @@ Public Class LKResourceLocationViewModelCollection
 
 #Region "Public Function "
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
-    VMLK.Where(Function(x As LKResourceLocationViewModel) x.ID = ID).FirstOrDefault().LookupChanged(String.Empty)
+    VMLK?.Where(Function(x As LKResourceLocationViewModel) x.ID = ID).FirstOrDefault()?.LookupChanged(String.Empty)
   End Sub
 
 
