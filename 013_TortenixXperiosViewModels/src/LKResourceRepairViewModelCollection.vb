@@ -35,7 +35,7 @@ Public Class LKResourceRepairViewModelCollection
                              End Function)
                     Return Nothing
                 Else
-                    Dim tmpList As IEnumerable(Of LKContactViewModel)
+                    Dim tmpList As IEnumerable(Of LKResourceRepairViewModel)
 
                     tmpList = GetFilteredLKList()
 
@@ -87,9 +87,9 @@ Public Class LKResourceRepairViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim tmpVM As LKResourceRepairViewModel
 
-        tmpVM = VMLK.Where(Function(x) x.LKResourceRepairModel.ResourceRepairID = ID).FirstOrDefault
+        tmpVM = VMLK?.Where(Function(x) x.LKResourceRepairModel.ResourceRepairID = ID).FirstOrDefault
 
-        tmpVM.LookupChanged("")
+        tmpVM?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
