@@ -78,7 +78,7 @@ Public Class LKResourceTypeViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid) 'OK
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext) 'OK
