@@ -21,6 +21,7 @@ Public Class LKResourceViewModelCollection
                 'check if there is a collection, if not get data
                 If VMLK Is Nothing Then
                     If Not GettingData Then
+                        GettingData = True
                         ' The load runs off the calling thread and this getter returns at once.
                         ' After filling VMLK, the loads raise VMFilteredLK so the view reads this
                         ' property again.
@@ -45,7 +46,7 @@ Public Class LKResourceViewModelCollection
                                          End If
                                          GettingData = False
                                      End If
-                                 End Function)
+                                 End Function).ContinueWith(Sub(t) GettingData = False)
                     End If
                     ' Nothing here means no rows have been loaded yet, not an empty result.
                     Return Nothing
@@ -54,7 +55,7 @@ Public Class LKResourceViewModelCollection
                 'common search functionality
 
                 'check if filtering on LK record
-                Dim flist As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                Dim flist As IEnumerable(Of LKResourceViewModel) = GetFilteredLKList()
                 ' A non-Nothing result from GetFilteredLKList takes precedence over the status
                 ' filtering below.
                 If flist IsNot Nothing Then Return flist
@@ -240,11 +241,13 @@ Public Class LKResourceViewModelCollection
         m_IncludeEquipment = False
         m_IncludeCostumes = False
         VMLK = Nothing
-        RaisePropertyChanged("vmFilteredLK")
+        RaisePropertyChanged("VMFilteredLK")
         RaisePropertyChanged("IncludeAvailable")
         RaisePropertyChanged("IncludeInRepair")
         RaisePropertyChanged("IncludeDisposed")
         RaisePropertyChanged("IncludeHire")
+        RaisePropertyChanged("IncludePupilViaSchoolHire")
+        RaisePropertyChanged("IncludeSchoolHire")
         RaisePropertyChanged("IncludeAll")
         RaisePropertyChanged("IncludeInstruments")
         RaisePropertyChanged("IncludeSheetMusic")
@@ -268,7 +271,7 @@ Public Class LKResourceViewModelCollection
                 RaisePropertyChanged("IncludeAvailable")
                 'this will signal the view to go an get its self
                 VMLK = Nothing
-                RaisePropertyChanged("vmFilteredLK")
+                RaisePropertyChanged("VMFilteredLK")
             End If
         End Set
     End Property
@@ -283,7 +286,7 @@ Public Class LKResourceViewModelCollection
                 RaisePropertyChanged("IncludeDisposed")
                 'this will signal the view to go an get its self
                 VMLK = Nothing
-                RaisePropertyChanged("vmFilteredLK")
+                RaisePropertyChanged("VMFilteredLK")
             End If
         End Set
     End Property
@@ -298,7 +301,7 @@ Public Class LKResourceViewModelCollection
                 RaisePropertyChanged("IncludeInRepair")
                 'this will signal the view to go an get its self
                 VMLK = Nothing
-                RaisePropertyChanged("vmFilteredLK")
+                RaisePropertyChanged("VMFilteredLK")
             End If
         End Set
     End Property
@@ -313,7 +316,7 @@ Public Class LKResourceViewModelCollection
                 RaisePropertyChanged("IncludePupilViaSchoolHire")
                 'this will signal the view to go an get its self
                 VMLK = Nothing
-                RaisePropertyChanged("vmFilteredLK")
+                RaisePropertyChanged("VMFilteredLK")
             End If
         End Set
     End Property
@@ -328,7 +331,7 @@ Public Class LKResourceViewModelCollection
                 RaisePropertyChanged("IncludeSchoolHire")
                 'this will signal the view to go an get its self
                 VMLK = Nothing
-                RaisePropertyChanged("vmFilteredLK")
+                RaisePropertyChanged("VMFilteredLK")
             End If
         End Set
     End Property
@@ -343,7 +346,7 @@ Public Class LKResourceViewModelCollection
                 RaisePropertyChanged("IncludeHire")
                 'this will signal the view to go an get its self
                 VMLK = Nothing
-                RaisePropertyChanged("vmFilteredLK")
+                RaisePropertyChanged("VMFilteredLK")
             End If
         End Set
     End Property
@@ -358,7 +361,7 @@ Public Class LKResourceViewModelCollection
                 RaisePropertyChanged("IncludeAll")
                 'this will signal the view to go an get its self
                 VMLK = Nothing
-                RaisePropertyChanged("vmFilteredLK")
+                RaisePropertyChanged("VMFilteredLK")
             End If
         End Set
     End Property
@@ -373,7 +376,7 @@ Public Class LKResourceViewModelCollection
                 RaisePropertyChanged("IncludeInstruments")
                 'this will signal the view to go an get its self
                 VMLK = Nothing
-                RaisePropertyChanged("vmFilteredLK")
+                RaisePropertyChanged("VMFilteredLK")
             End If
         End Set
     End Property
@@ -388,7 +391,7 @@ Public Class LKResourceViewModelCollection
                 RaisePropertyChanged("IncludeSheetMusic")
                 'this will signal the view to go an get its self
                 VMLK = Nothing
-                RaisePropertyChanged("vmFilteredLK")
+                RaisePropertyChanged("VMFilteredLK")
             End If
         End Set
     End Property
@@ -403,7 +406,7 @@ Public Class LKResourceViewModelCollection
                 RaisePropertyChanged("IncludeCostumes")
                 'this will signal the view to go an get its self
                 VMLK = Nothing
-                RaisePropertyChanged("vmFilteredLK")
+                RaisePropertyChanged("VMFilteredLK")
             End If
         End Set
     End Property
@@ -418,7 +421,7 @@ Public Class LKResourceViewModelCollection
                 RaisePropertyChanged("IncludeEquipment")
                 'this will signal the view to go an get its self
                 VMLK = Nothing
-                RaisePropertyChanged("vmFilteredLK")
+                RaisePropertyChanged("VMFilteredLK")
             End If
         End Set
     End Property
