@@ -17,8 +17,10 @@ Public Class LKSLARequestChangeEventViewModelCollection
 			' A 36-character filter with a hyphen at index 8 is taken as a GUID string and
 			' matched against ID exactly. Any other filter goes through the shared filter
 			' logic.
-			If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-				Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
+			If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+				Dim filterID As Guid
+				If Not Guid.TryParse(LKFilter, filterID) Then Return Nothing
+				Return VMLK.Where(Function(x) x.ID = filterID)
 			Else
 				Try
 					If VMLK Is Nothing Then
