@@ -13,8 +13,8 @@ Public Class LKSLARequestChangeViewModelCollection
             ' Just a small speed up.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 ' A 36-character filter with a hyphen after the first eight characters is taken as
-                ' an identifier in Guid text form and matched exactly, skipping the text filter.
-                Return VMLK.Where(Function(x) x.LKSLARequestChangeModel.ID.ToString = LKFilter)
+                ' an identifier in Guid text and matched ignoring case, skipping the text filter.
+                Return VMLK.Where(Function(x) String.Equals(x.LKSLARequestChangeModel.ID.ToString, LKFilter, StringComparison.OrdinalIgnoreCase))
             End If
             Try
                 Dim vm As IEnumerable(Of LKSLARequestChangeViewModel) = Nothing
