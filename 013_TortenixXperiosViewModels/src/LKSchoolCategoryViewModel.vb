@@ -11,11 +11,11 @@ Public Class LKSchoolCategoryViewModelCollection : Inherits LKBaseViewModelColle
     '//////////////////////////////////////////////////////////////////////////////////////////////
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKSchoolCategoryViewModel)
         Get
-            ' A 36-character filter with a dash at index 8 has the shape of GUID text. It still
-            ' matches descriptions by case-insensitive prefix, but this branch applies neither the
+            ' A 36-character filter with a dash at index 8 has the shape of GUID text. It is
+            ' matched case-insensitively against item IDs, and this branch applies neither the
             ' archive filter nor the LookupTakeNo limit.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.SchoolCategoryDsc.ToLower.StartsWith(LKFilter.ToLower))
+                Return VMLK.Where(Function(x) String.Equals(x.ID.ToString, LKFilter, StringComparison.OrdinalIgnoreCase))
             Else
                 ' Any exception while building the filtered list yields Nothing, so bindings and
                 ' callers of this property must handle a null sequence.
@@ -69,8 +69,9 @@ Public Class LKSchoolCategoryViewModelCollection : Inherits LKBaseViewModelColle
     End Sub
     '//////////////////////////////////////////////////////////////////////////////////////////////
     Overrides Sub RefreshModifiedItem(ID As Guid)
+        If VMLK Is Nothing Then Return
         Dim item = VMLK.Where(Function(t) t.ID = ID).FirstOrDefault
-        item.LookupChanged("")
+        If item IsNot Nothing Then item.LookupChanged("")
     End Sub
     '/////////////////////////////////////////////////////////////////////////////////////////////
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
