@@ -10,6 +10,7 @@ Public Class LKSchoolTypeViewModelCollection
             ' A filter of 36 characters with a dash at index 8 is taken as a record ID. It matches
             ' ID text ignoring case, and it skips both the archive filter and the LookupTakeNo
             ' cap.
+            If VMLK Is Nothing Then Return Nothing
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then ' look for a GUID
                 Return From lk In VMLK Where lk.ID.ToString.ToLower = LKFilter.ToLower
             End If
@@ -62,7 +63,7 @@ Public Class LKSchoolTypeViewModelCollection
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim VMChangedLK = (From SK In VMLK Where SK.ID = ID).FirstOrDefault
-        VMChangedLK.LookupChanged("")
+        If VMChangedLK IsNot Nothing Then VMChangedLK.LookupChanged("")
     End Sub
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of Core.ServerReplyContext)
         Dim srcReply = Await (New DataProxy.SchoolTypeProxy).SchoolTypeLookupAsync(Predicate)
