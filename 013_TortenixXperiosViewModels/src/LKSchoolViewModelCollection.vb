@@ -40,7 +40,7 @@ Public Class LKSchoolViewModelCollection
                     Return Nothing
                 Else
                     'First check if the "directry" can resolve it otherwise we need to do a full table search
-                    Dim LookupList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim LookupList As IEnumerable(Of LKSchoolViewModel) = GetFilteredLKList()
 
                     'if a lookup list was created then we have exaclty what we need to see and we can
                     'just return that
@@ -96,15 +96,17 @@ Public Class LKSchoolViewModelCollection
     ''' <returns></returns>
     Public Overrides Function GetFilteredLKList() As IEnumerable(Of LKBaseViewModel)
 
+        Dim Source As IEnumerable(Of LKSchoolViewModel) = If(XperiosViewModel.IncludeArchive, VMLK.AsEnumerable(), VMLK.Where(Function(x) x.Archive = False))
+
         'if it contains an @ then its and email address that is being searched
         If LKFilter.Contains("@") Then
-            Return VMLK.Where(Function(x) x.Email.ToLower.Contains(LKFilter.ToLower) Or x.ContactName.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
+            Return Source.Where(Function(x) x.Email.ToLower.Contains(LKFilter.ToLower) Or x.ContactName.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
         ElseIf Not Text.RegularExpressions.Regex.IsMatch(LKFilter, "[a-zA-Z]+") And LKFilter.Length > 5 Then
             'this is used to filter on the phone number or the DfE number
 
-            Return VMLK.Where(Function(x) x.LandLine1.Replace(" ", "").ToLower.StartsWith(LKFilter.Replace(" ", "")) Or x.DFENumber.Replace(" ", "").ToLower.StartsWith(LKFilter.Replace(" ", ""))).Take(XperiosViewModel.LookupTakeNo)
+            Return Source.Where(Function(x) x.LandLine1.Replace(" ", "").ToLower.StartsWith(LKFilter.Replace(" ", "")) Or x.DFENumber.Replace(" ", "").ToLower.StartsWith(LKFilter.Replace(" ", ""))).Take(XperiosViewModel.LookupTakeNo)
         Else
-            Dim LKList = VMLK.Where(Function(x) x.ContactName.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
+            Dim LKList = Source.Where(Function(x) x.ContactName.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
             Return LKList
         End If
     End Function
@@ -157,7 +159,7 @@ Public Class LKSchoolViewModelCollection
     ''' </summary>
     ''' <param name="ID"></param>
     Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
 #End Region
