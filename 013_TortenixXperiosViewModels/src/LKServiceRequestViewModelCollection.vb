@@ -16,6 +16,7 @@ Public Class LKServiceRequestViewModelCollection
             ' the default Guid text form, and only the request whose ID text equals it is
             ' returned.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+                If VMLK Is Nothing Then Return Nothing
                 Return VMLK.Where(Function(x) x.ID.ToString = LKFilter)
             Else
                 Try
@@ -61,7 +62,7 @@ Public Class LKServiceRequestViewModelCollection
 #Region "#Async Methods"
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim lookup = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        lookup.LookupChanged("")
+        If lookup IsNot Nothing Then lookup.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
