@@ -179,7 +179,7 @@ Public Class LKSessionViewModel
     Public ReadOnly Property EndDateTime As Nullable(Of Date) Implements ILKSessionViewModel.EndDateTime
         Get
             ' In design mode a placeholder date is shown.
-            If Bootstrapper.IsDesignMode OrElse LKSessionModel Is Nothing Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
             If LKSessionModel Is Nothing Then Return Nothing
             If LKSessionModel.EndDateTime.HasValue Then Return LKSessionModel.EndDateTime
             Return Nothing
