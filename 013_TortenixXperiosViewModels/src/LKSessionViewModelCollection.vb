@@ -9,7 +9,7 @@ Public Class LKSessionViewModelCollection
     Private Sub ListChanged(sender As Object, e As EventArgs)
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault().LookupChanged("")
+        VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
         Dim sp As New DataProxy.SessionProxy
