@@ -19,11 +19,11 @@ Public Class LKSignupOptionViewModelCollection
                     lGUIDSearch = True
                 End If
             End If
-            ' This branch matches by SignupDsc prefix. It applies neither the archive rule nor
+            ' This branch matches by item ID. It applies neither the archive rule nor
             ' the LookupTakeNo cap, and it runs outside the Try.
             If lGUIDSearch Then
                 Return VMLK.Where(
-                    Function(x) x.SignupDsc.ToLower.StartsWith(Me.LKFilter.ToLower)
+                    Function(x) x.ID.ToString.ToLower = lLKFilter.ToLower
                 )
             Else
                 ' Where and Take are lazy, so this Try covers only building the query. Errors
@@ -283,9 +283,8 @@ Public Class LKSignupOptionViewModel
             If (Bootstrapper.IsDesignMode OrElse LKSignupOptionModel Is Nothing) Then
                 Return 1
             Else
-                ' TemplateNo on the model is nullable. Value requires it to be set once a
-                ' model is present.
-                Return Me.LKSignupOptionModel.TemplateNo.Value
+                ' TemplateNo on the model is nullable. An empty value is read as 0.
+                Return Me.LKSignupOptionModel.TemplateNo.GetValueOrDefault()
             End If
         End Get
     End Property
