@@ -14,7 +14,7 @@ Public Class LKSignupRequestViewModelCollection
       ' A filter shaped like a GUID string (36 characters, hyphen at index 8) is matched as a
       ' business-name prefix only, and bypasses GetFilteredLKList, the archive rule and the
       ' LookupTakeNo limit.
-      If (LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-") Then
+      If (VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-") Then
         Return VMLK.Where(Function(x) x.BusinessName.ToLower().StartsWith(LKFilter.ToLower()))
       End If
 
