@@ -37,7 +37,7 @@ Public Class LKStudyItemViewModelCollection
       If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
         ' A 36-character filter with a hyphen at the ninth position has the shape of a Guid
         ' string; this branch applies no archive filter and no LookupTakeNo limit.
-        Return VMLK.Where(Function(x) x.StudyItemDsc.ToLower.StartsWith(Me.LKFilter.ToLower))
+        Return VMLK.Where(Function(x) x.ID.ToString.ToLower = Me.LKFilter.ToLower)
       End If
 
       Try
