@@ -16,6 +16,7 @@ Public Class LKStudyMemberItemViewModelCollection
                 ' VMFilteredLK so bindings read again.
                 If VMLK Is Nothing Then
                     If GettingData = True Then Return Nothing
+                    GettingData = True
                     Task.Run(Async Function()
                                  '## CODE SMELL!!
                                  If LKFilter.Length = 36 Then
@@ -25,6 +26,7 @@ Public Class LKStudyMemberItemViewModelCollection
                                          ' Doubled apostrophes keep the filter inside the quoted
                                          ' literal.
                                          Await LoadLookupItemsAsync("StudyMemberItem = '" & LKFilter.ToLower.Replace("'", "''") & "'")
+                                         GettingData = False
                                          Exit Function
                                      End If
                                  End If
@@ -80,9 +82,10 @@ Public Class LKStudyMemberItemViewModelCollection
 
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        If VMLK Is Nothing Then Exit Sub
         Dim ModifiedItem = (From ViewModel In VMLK Where ViewModel.ID = ID).FirstOrDefault
 
-        ModifiedItem.LookupChanged("")
+        ModifiedItem?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
