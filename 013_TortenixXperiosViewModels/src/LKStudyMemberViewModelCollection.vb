@@ -12,17 +12,21 @@ Public Class LKStudyMemberViewModelCollection
                     If GettingData Then
                         Return Nothing
                     Else
+                        GettingData = True
                         Task.Run(Async Function()
-                                     ' A 36-character filter with a dash at index 8 is treated as
-                                     ' a GUID string and matched exactly, lowercased, with single
-                                     ' quotes doubled for the predicate.
-                                     If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
-                                         Await LoadLookupItemsAsync("StudyMember = '" & LKFilter.ToLower().Replace("'", "''") & "'")
-                                         Return
-                                     ElseIf Not Await LoadLargeTableLKRecordsAsync() AndAlso LKFilter.Length >= 3 Then
-                                         Await LoadLookupItemsAsync("Study like '" & LKFilter.Replace("'", "''") & "%'")
-                                     End If
-                                     GettingData = False
+                                     Try
+                                         ' A 36-character filter with a dash at index 8 is treated as
+                                         ' a GUID string and matched exactly, lowercased, with single
+                                         ' quotes doubled for the predicate.
+                                         If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
+                                             Await LoadLookupItemsAsync("StudyMember = '" & LKFilter.ToLower().Replace("'", "''") & "'")
+                                             Return
+                                         ElseIf Not Await LoadLargeTableLKRecordsAsync() AndAlso LKFilter.Length >= 3 Then
+                                             Await LoadLookupItemsAsync("Study like '" & LKFilter.Replace("'", "''") & "%'")
+                                         End If
+                                     Finally
+                                         GettingData = False
+                                     End Try
                                  End Function)
                         ' Callers get Nothing while loading; LoadLookupItemsAsync raises the
                         ' change notification so the list is read again.
