@@ -23,9 +23,10 @@ Public Class LKStudyViewModel
         End Get
         Set(value As LKStudyModel)
             MyBase.LKBaseModel = value
-            ' Only the name "LKStudyModel" is raised here. The field properties are computed
-            ' from this model on each read.
+            ' The name "LKStudyModel" is raised, then an empty name so bound views re-read every
+            ' property. The field properties are computed from this model on each read.
             RaisePropertyChanged("LKStudyModel")
+            RaisePropertyChanged(String.Empty)
         End Set
     End Property
 
