@@ -16,7 +16,8 @@ Public Class LKStudyViewModelCollection
 				' Archived entries are removed after the union, and the cap is applied once more
 				' to the combined result.
 				Dim FilteredList As IEnumerable(Of LKStudyViewModel) = GetFilteredLKList()
-				If FilteredList IsNot Nothing Then
+				Dim FilterID As Guid
+				If FilteredList IsNot Nothing AndAlso Not (LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, FilterID)) AndAlso Not LKFilter.StartsWith("#") Then
 					If XperiosViewModel.IncludeArchive Then
 						Return FilteredList.Take(XperiosViewModel.LookupTakeNo)
 					Else
@@ -59,7 +60,7 @@ Public Class LKStudyViewModelCollection
 	End Sub
 	Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
 		Dim Item As LKStudyViewModel = (From v As LKStudyViewModel In VMLK Where v.ID = ID).FirstOrDefault
-		Item.LookupChanged("")
+		If Item IsNot Nothing Then Item.LookupChanged("")
 	End Sub
 	Public Property FilterByAcademicYear As Boolean
 		Get
