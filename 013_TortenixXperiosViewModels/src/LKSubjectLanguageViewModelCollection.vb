@@ -10,8 +10,10 @@ Public Class LKSubjectLanguageViewModelCollection
             ' A 36-character filter with a dash at index 8 is read as a record id in the standard
             ' Guid text form. It returns only the matching item and skips GetFilteredLKList.
             If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
+                Dim filterId As Guid
+                If Not Guid.TryParse(Me.LKFilter, filterId) Then Return Enumerable.Empty(Of LKSubjectLanguageViewModel)()
                 Return From vm As LKSubjectLanguageViewModel In Me.VMLK
-                    Where vm.LKSubjectLanguageModel.ID = Guid.Parse(Me.LKFilter)
+                    Where vm.LKSubjectLanguageModel.ID = filterId
             End If
             Try
                 If Me.VMLK Is Nothing Then Return Nothing
