@@ -66,9 +66,9 @@ Public Class LKTableColumnEnumValuesViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        ' ID must be present in VMLK, since FirstOrDefault gives Nothing when no entry
+        ' An ID absent from VMLK is ignored, since FirstOrDefault gives Nothing when no entry
         ' matches.
-        VMLK.Where(Function(LK) LK.ID = ID).FirstOrDefault().LookupChanged("")
+        VMLK.Where(Function(LK) LK.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
