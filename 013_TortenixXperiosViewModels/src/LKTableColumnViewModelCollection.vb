@@ -97,7 +97,7 @@ Public Class LKTableColumnViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         ' Only the first item with this ID is refreshed.
-        VMLK.Where(Function(LK As LKTableColumnViewModel) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK?.Where(Function(LK As LKTableColumnViewModel) LK.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
 #End Region
