@@ -292,10 +292,9 @@ Public Class LKTableViewModel
     End Property
 
     Public Overrides Function GetAbbrv() As String
-        ' The first three characters of DisplayName are skipped before abbreviating. A DisplayName
-        ' shorter than three characters makes Substring throw ArgumentOutOfRangeException, and one
-        ' of exactly three gives an empty string.
-        Return CoreFunctions.GetAbbreviation(DisplayName.Substring(3))
+        ' The first three characters of DisplayName are skipped before abbreviating. One of three
+        ' characters or fewer gives an empty string.
+        Return CoreFunctions.GetAbbreviation(If(DisplayName.Length > 3, DisplayName.Substring(3), ""))
     End Function
 
     '==================================================================
