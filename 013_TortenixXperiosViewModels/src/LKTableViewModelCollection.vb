@@ -13,7 +13,7 @@ Public Class LKTableViewModelCollection
             ' against the exact ID. Guid.ToString gives lowercase, so the filter is lowered to
             ' compare. This branch runs outside the Try and skips both the archive filter and the
             ' LookupTakeNo cap.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 Return VMLK.Where(Function(x) x.ID.ToString = LKFilter.ToLower)
             End If
             Try
@@ -83,7 +83,7 @@ Public Class LKTableViewModelCollection
 
     Public Overloads Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim Item = VMLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
-        Item.LookupChanged("")
+        If Item IsNot Nothing Then Item.LookupChanged("")
     End Sub
 
     Public Overloads Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
