@@ -395,9 +395,9 @@ Public Class LKTaskItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    ' Integer = Nothing is the same as = 0. Under Notspecified, a Generic task, or
-                    ' one with no model, hides the field.
-                    If Me.TaskType = Nothing Then Return False
+                    ' Code 0 is the valid Generic type, so under Notspecified only a missing model
+                    ' hides the field.
+                    If Me.LKTaskItemModel Is Nothing Then Return False
                     Return True
                 Case Else
                     Return False
