@@ -418,7 +418,7 @@ Public Class LKTaskResultViewModel
     Get
       ' An empty or Nothing colour resolves to the ARGB string for opaque black, #FF000000, so
       ' colour bindings always get a parseable value.
-      If Me.ColourHex = "" Then Return "#FF000000"
+      If Bootstrapper.IsDesignMode OrElse LKTaskResultModel Is Nothing OrElse Me.ColourHex = "" Then Return "#FF000000"
       Return Me.ColourHex
     End Get
   End Property
