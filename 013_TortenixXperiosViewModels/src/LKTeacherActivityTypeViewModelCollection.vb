@@ -37,8 +37,8 @@ Public Class LKTeacherActivityTypeViewModelCollection
     Get
       ' Filter text shaped like a GUID string (36 characters, hyphen at index 8) skips both the
       ' archive filter and the LookupTakeNo cap.
-      If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-        Return VMLK.Where(Function(x) x.TeacherActivityTypeDsc.ToLower.StartsWith(LKFilter.ToLower))
+      If Not VMLK Is Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+        Return VMLK.Where(Function(x) String.Equals(x.ID.ToString, LKFilter, StringComparison.OrdinalIgnoreCase))
       End If
 
       Try
@@ -83,7 +83,7 @@ Public Class LKTeacherActivityTypeViewModelCollection
                                                  Where(Function(x) x.ID = ID).
                                                  FirstOrDefault
 
-    LKViewModel.LookupChanged()
+    If Not LKViewModel Is Nothing Then LKViewModel.LookupChanged()
 
   End Sub
 #End Region
