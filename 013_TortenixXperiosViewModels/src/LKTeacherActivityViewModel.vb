@@ -203,10 +203,11 @@ Public Class LKTeacherContractAgreementViewModelCollection
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKTeacherContractAgreementViewModel)
     Get
         ' A 36-character filter with a hyphen at index 8 matches the hyphenated GUID text layout
-        ' (8-4-4-4-12), so it is taken as an ID and selects that one item instead of running the
-        ' text filter.
-        If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-            Return Me.VMLK.Where(Function(item As LKTeacherContractAgreementViewModel) item.ID = Guid.Parse(LKFilter))
+        ' (8-4-4-4-12); if it also parses as a GUID, it is taken as an ID and selects that one item
+        ' instead of running the text filter.
+        Dim MyFilterID As Guid
+        If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, MyFilterID) Then
+            Return Me.VMLK.Where(Function(item As LKTeacherContractAgreementViewModel) item.ID = MyFilterID)
         Else
             Try
                 If Me.VMLK Is Nothing Then Return Nothing
