@@ -20,10 +20,11 @@ Public Class LKTeacherActivityViewModelCollection
     ''' </summary>
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKTeacherActivityViewModel)
         Get
-            ' A filter shaped like a Guid string (36 characters, hyphen at index 8) is matched by
-            ' item ID instead of by text.
-            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
-                Return Me.VMLK.Where(Function(x) x.ID = Guid.Parse(Me.LKFilter))
+            ' A filter shaped like a Guid string (36 characters, hyphen at index 8) that parses as
+            ' a Guid is matched by item ID instead of by text.
+            Dim gFilter As Guid
+            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(Me.LKFilter, gFilter) Then
+                Return Me.VMLK.Where(Function(x) x.ID = gFilter)
             Else
                 ' Any exception while filtering yields Nothing rather than propagating to the
                 ' binding.
@@ -68,7 +69,7 @@ Public Class LKTeacherActivityViewModelCollection
     ''' </summary>
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         ' Only the first item with this ID is notified.
-        Me.VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+        Me.VMLK.Where(Function(x) x.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
