@@ -58,7 +58,7 @@ Public Class LKTeacherContractFTEViewModelCollection
     '*******************
     Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
         Dim lcCurLK = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault()
-        lcCurLK.LookupChanged("")
+        If lcCurLK IsNot Nothing Then lcCurLK.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "") As Task(Of ServerReplyContext)
