@@ -10,11 +10,12 @@ Public Class LKTeacherContractViewModelCollection
 
     Public ReadOnly Property VMFilteredLK() As IEnumerable(Of LKTeacherContractViewModel)
         Get
-            ' A 36-character filter with a hyphen at index 8 is taken as a GUID. It matches by ID
+            ' A 36-character filter with a hyphen at index 8 that parses as a GUID matches by ID
             ' alone, ignoring archive state and the take limit.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            Dim FilterID As Guid
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, FilterID) Then
                 'GUID filter should be set when we have selected a list an want to find by GUID
-                Return VMLK.Where(Function(x) x.LKTeacherContractModel.ID = Guid.Parse(LKFilter))
+                Return VMLK.Where(Function(x) x.LKTeacherContractModel.ID = FilterID)
             End If
             Try
                 If VMLK Is Nothing Then Return Nothing
@@ -70,8 +71,9 @@ Public Class LKTeacherContractViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
+        If VMLK Is Nothing Then Return
         Dim ModifiedItem = VMLK.Where(Function(x) x.LKTeacherContractModel.ID = ID).FirstOrDefault
-        ModifiedItem.LookupChanged("")
+        If ModifiedItem IsNot Nothing Then ModifiedItem.LookupChanged("")
 
     End Sub
 
