@@ -14,7 +14,7 @@ Public Class LKTeacherPayClaimViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.LKTeacherPayClaimModel.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK?.Where(Function(x) x.LKTeacherPayClaimModel.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
