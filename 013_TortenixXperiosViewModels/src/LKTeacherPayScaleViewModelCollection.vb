@@ -14,10 +14,14 @@ Public Class LKTeacherPayScaleViewModelCollection
     ''' </summary>
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKTeacherPayScaleViewModel)
         Get
-            ' A 36-character filter with a hyphen at index 8 is treated as a record ID and
-            ' matched exactly. The Guid is parsed per item only when the result is enumerated.
-            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.ID = New Guid(Me.LKFilter))
+            ' A 36-character filter with a hyphen at index 8 that parses as a Guid is treated as
+            ' a record ID and matched exactly. The Guid is parsed once, before filtering.
+            Dim tmpFilterID As Guid
+            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(Me.LKFilter, tmpFilterID) Then
+                If (VMLK Is Nothing) Then
+                    Return Nothing
+                End If
+                Return VMLK.Where(Function(x) x.ID = tmpFilterID)
             Else
                 Try
                     If (VMLK Is Nothing) Then
@@ -71,7 +75,9 @@ Public Class LKTeacherPayScaleViewModelCollection
     ''' </summary>
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim tmpLLK As LKTeacherPayScaleViewModel = (From x In VMLK Where x.ID = ID).FirstOrDefault
-        tmpLLK.LookupChanged("")
+        If tmpLLK IsNot Nothing Then
+            tmpLLK.LookupChanged("")
+        End If
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
