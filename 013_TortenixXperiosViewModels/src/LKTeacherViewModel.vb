@@ -1100,7 +1100,7 @@ Public ReadOnly Property [EWCRegistrationCategory_Formatted] As String
     Get
         Dim strResult = ""
         If UserGetFormattedValue("EWCRegistrationCategory", strResult) = False Then
-            If ([EWCRegistrationCategory] And 0) <> 0 Then
+            If [EWCRegistrationCategory] = 0 Then
                 If Not strResult = "" Then
                     strResult += " And "
                 End If
@@ -1191,7 +1191,7 @@ Public ReadOnly Property [EWCRegistrationCategory_Formatted] As String
                 strResult += "FE Teacher"
             End If
         End If
-        ' A value of 0 yields "", and bits outside the thirteen tested above add no text.
+        ' A value of 0 yields "None", and bits outside the thirteen tested above add no text.
         Return strResult
     End Get
 End Property
