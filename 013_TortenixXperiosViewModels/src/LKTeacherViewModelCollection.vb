@@ -9,10 +9,11 @@ Public Class LKTeacherViewModelCollection
 
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKTeacherViewModel)
         Get
-            ' A 36-character filter with a hyphen at index 8 has the layout of GUID text, so it
+            ' A 36-character filter with a hyphen at index 8 that parses as GUID text
             ' selects by record ID instead of by name.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return Me.VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
+            Dim filterID As Guid
+            If Me.VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, filterID) Then
+                Return Me.VMLK.Where(Function(x) x.ID = filterID)
             Else
                 Try
 
@@ -65,8 +66,7 @@ Public Class LKTeacherViewModelCollection
 
         Me.VMLK _
             .Where(Function(x) x.ID = ID) _
-            .FirstOrDefault _
-            .LookupChanged("")
+            .FirstOrDefault?.LookupChanged("")
 
     End Sub
 
