@@ -71,8 +71,8 @@ Public Class LKTeachingGroupViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        ' The ID must be present in VMLK; FirstOrDefault gives Nothing otherwise.
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+        ' An ID that is not present in VMLK is ignored.
+        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
