@@ -10,7 +10,7 @@ Public Class LKTortenixFormItemViewModelCollection
         Get
             ' A 36-character filter with a dash at position 8 is taken as an identifier, so only
             ' items with that ID are returned, bypassing the text filter.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
             End If
             Try
@@ -49,7 +49,7 @@ Public Class LKTortenixFormItemViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
