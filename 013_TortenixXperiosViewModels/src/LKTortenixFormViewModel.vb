@@ -16,9 +16,9 @@ Public Class LKTortenixFormViewModelCollection
             ' If this is a GUID, return GUID list
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 ' A 36-character filter with a hyphen at index 8 is read as a GUID string. It is
-                ' matched as a case-insensitive prefix of the description, with no archive filter
+                ' matched case-insensitively against the row ID, with no archive filter
                 ' and no LookupTakeNo cap.
-                Return VMLK.Where(Function(x) x.TortenixFormDsc.ToLower.StartsWith(LKFilter.ToLower))
+                Return VMLK.Where(Function(x) x.ID.ToString.ToLower = LKFilter.ToLower)
             End If
 
             Try
