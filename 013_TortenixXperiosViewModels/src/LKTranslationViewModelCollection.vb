@@ -19,9 +19,9 @@ Partial Public Class LKTranslationViewModelCollection
     ''' </summary>
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKTranslationViewModel)
         Get
-            ' If can be sure this is an ID, Why not directly select the ID?
-            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
-                Return Me.VMLK.Where(Function(x) CBool(x.Source.ToLower.StartsWith(Me.LKFilter.ToLower)))
+            ' A GUID-shaped filter selects the entry by its ID.
+            If Me.VMLK IsNot Nothing AndAlso Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
+                Return Me.VMLK.Where(Function(x) x.ID.ToString.Equals(Me.LKFilter, StringComparison.OrdinalIgnoreCase))
             End If
 
             Try
