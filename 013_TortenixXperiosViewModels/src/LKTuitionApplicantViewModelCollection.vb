@@ -37,7 +37,7 @@ Public Class LKTuitionApplicantViewModelCollection
 
                     ' A non-Nothing list from GetFilteredLKList bypasses the archive filter and
                     ' the LookupTakeNo limit.
-                    Dim TestLK As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                    Dim TestLK As IEnumerable(Of LKTuitionApplicantViewModel) = GetFilteredLKList()
                     If Not TestLK Is Nothing Then
                         Return TestLK
                     End If
@@ -76,7 +76,7 @@ Public Class LKTuitionApplicantViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.LKTuitionApplicantModel.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK?.Where(Function(x) x.LKTuitionApplicantModel.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()
