@@ -10,12 +10,13 @@ Public Class LKUserGroupRightViewModelCollection
 
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKUserGroupRightViewModel)
         Get
-            ' A 36-character filter with a hyphen at position 8 is read as a record ID and
+            ' A 36-character filter with a hyphen at position 8 that parses as a GUID is read as a record ID and
             ' matched exactly against ID. Any other filter text falls through to the full list
             ' ordered by menu name.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            Dim filterID As Guid
+            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, filterID) Then
                 ' look for a single record (ID of LK)
-                Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
+                Return VMLK.Where(Function(x) x.ID = filterID)
             Else
                 ' Pure string search on active - ordered list
                 Try
@@ -56,7 +57,7 @@ Public Class LKUserGroupRightViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
-        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
 
     Public Overrides Function GetFilteredLKList() As IEnumerable(Of LKBaseViewModel)
