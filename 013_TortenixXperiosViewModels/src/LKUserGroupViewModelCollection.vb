@@ -13,10 +13,10 @@ Public Class LKUserGroupViewModelCollection
     Public ReadOnly Property VMFilteredLK() As IEnumerable(Of LKUserGroupViewModel)
         Get
             ' A 36-character filter with "-" at index 8 has the shape of a GUID string. This
-            ' branch returns every case-insensitive prefix match on UserGroupDsc, ignoring
+            ' branch returns every entry whose ID matches it case-insensitively, ignoring
             ' IncludeArchive and LookupTakeNo.
             If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
-                Return Me.VMLK.Where(Function(x) x.UserGroupDsc.ToLower.StartsWith(Me.LKFilter.ToLower))
+                Return Me.VMLK.Where(Function(x) String.Equals(x.ID.ToString(), Me.LKFilter, StringComparison.OrdinalIgnoreCase))
             End If
             Try
                 If Me.VMLK Is Nothing Then Return Nothing
