@@ -19,7 +19,7 @@ Public Class LKUserRightViewModelCollection
             ' A filter that is 36 characters long with a hyphen at index 8 has the shape of a
             ' GUID (8-4-4-4-12 characters). This branch returns every prefix match on
             ' UserGroupDsc, with no archive filter and no LookupTakeNo limit.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 Return VMLK.Where(Function(x) x.UserGroupDsc.ToLower.StartsWith(LKFilter.ToLower))
             End If
             Try
