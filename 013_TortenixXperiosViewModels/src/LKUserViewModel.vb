@@ -513,12 +513,12 @@ Public Class LKUserViewModel
 
     ''' <summary>
     ''' Prefers the joined first and last name. It falls back to the email signature only when that
-    ''' join comes back empty.
+    ''' join comes back empty or only spaces.
     ''' </summary>
     Public Overrides ReadOnly Property DisplayName() As String
         Get
             Dim val As String = Me.GetDisplayName
-            If val = "" Then val = Me.EmailSignature
+            If val.Trim() = "" Then val = Me.EmailSignature
             Return val
         End Get
     End Property
