@@ -11,7 +11,7 @@ Public Class LKUserViewModelCollection
         Get
             ' A 36-character filter with a dash at position 8 is taken as an ID string and matched
             ' exactly, without the archive filter or the result limit.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 Return VMLK.Where(Function(x) x.ID.ToString = LKFilter)
             End If
 
