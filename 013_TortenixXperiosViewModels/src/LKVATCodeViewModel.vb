@@ -25,7 +25,7 @@ Public Class LKVATCodeViewModelCollection
             ' matches descriptions ending in it, case-insensitively. This branch applies
             ' neither the archive rule nor the LookupTakeNo cap, and it sits outside the Try,
             ' so exceptions here reach the caller.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 Return VMLK.Where(Function(x) x.VATCodeDsc.ToLower.EndsWith(LKFilter.ToLower))
             End If
 
