@@ -43,7 +43,7 @@ Public Class LKVenueRoomViewModelCollection
 					End If
 				End If
 				'Apply filtering
-				Dim aLK As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+				Dim aLK As IEnumerable(Of LKVenueRoomViewModel) = GetFilteredLKList()
 				If (aLK IsNot Nothing) Then Return aLK
 				If XperiosViewModel.IncludeArchive Then Return VMLK.Take(XperiosViewModel.LookupTakeNo)
 				Return VMLK.Where(Function(x As LKVenueRoomViewModel) Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
