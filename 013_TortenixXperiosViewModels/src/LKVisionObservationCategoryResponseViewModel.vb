@@ -19,9 +19,9 @@ Public Class LKVisionObservationCategoryResponseViewModelCollection
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKVisionObservationCategoryResponseViewModel)
         Get
             ' A filter of 36 characters with a hyphen at position 8 has the text shape of a
-            ' GUID; in that case the whole list is returned and no text filtering is applied.
+            ' GUID; in that case only the entry with that ID is returned and no text filtering is applied.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) True)
+                Return VMLK.Where(Function(x) String.Equals(x.ID.ToString(), LKFilter, StringComparison.OrdinalIgnoreCase))
             Else
                 Try
                     ' Callers must accept Nothing here, both before the first load and when
