@@ -12,7 +12,7 @@ Public Class LKVisionObservationCategoryViewModelCollection
             ' text skips GetFilteredLKList, the archive rule and the LookupTakeNo cap, and is only
             ' prefix-matched against the description.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-
+                If VMLK Is Nothing Then Return Nothing
                 Return VMLK.Where(Function(x) _
                    x.VisionObservationCategoryDsc.ToLower().StartsWith(LKFilter.ToLower()))
 
