@@ -53,9 +53,9 @@ Public Class LKVisionObservationQuestionResponseViewModelCollection
     End Sub
     '-----------------------------------------------------------------------------------------------------------------------
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        ' The ID must be present in VMLK, because FirstOrDefault gives Nothing when no item
+        ' An ID not present in VMLK is skipped, because FirstOrDefault gives Nothing when no item
         ' matches.
-        VMLK.Where(Function(m) m.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK.Where(Function(m) m.ID = ID).FirstOrDefault?.LookupChanged("")
     End Sub
     '-----------------------------------------------------------------------------------------------------------------------
     Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "") As Task(Of ServerReplyContext)
