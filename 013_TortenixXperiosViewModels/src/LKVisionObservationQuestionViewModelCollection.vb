@@ -15,7 +15,7 @@ Public Class LKVisionObservationQuestionViewModelCollection
 
         Get
             'Is Guid?
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 ' A 36-character filter with a hyphen at position 8 counts as a Guid. Matching is
                 ' a case-insensitive prefix on the ID text, and the archive and take limits do not
                 ' apply here.
@@ -93,8 +93,7 @@ Public Class LKVisionObservationQuestionViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Me.VMLK.
             Where(Function(x) x.ID = ID).
-            FirstOrDefault.
-            LookupChanged("")
+            FirstOrDefault?.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
