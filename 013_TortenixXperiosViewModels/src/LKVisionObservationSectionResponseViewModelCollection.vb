@@ -16,7 +16,8 @@ Public Class LKVisionObservationSectionResponseViewModelCollection
                 ' A 36-character filter with a hyphen at index 8 is read as an item ID; if it does
                 ' not parse, the Catch returns Nothing.
                 If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                    Return VMLK.Where(Function(pkl) pkl.ID = Guid.Parse(LKFilter))
+                    Dim locID As Guid = Guid.Parse(LKFilter)
+                    Return VMLK.Where(Function(pkl) pkl.ID = locID)
                 End If
                 If VMLK Is Nothing Then Return Nothing
                 Dim locFilteredLK As IEnumerable(Of LKVisionObservationSectionResponseViewModel) = GetFilteredLKList()
