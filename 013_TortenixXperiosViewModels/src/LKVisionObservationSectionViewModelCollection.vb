@@ -24,9 +24,9 @@ Public Class LKVisionObservationSectionViewModelCollection
       If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
 
         ' A GUID-shaped filter is 36 characters with a dash at index 8. On this path only a
-        ' case-insensitive prefix match on the description is applied, with no archive rule and
+        ' case-insensitive match of the item ID against the filter is applied, with no archive rule and
         ' no LookupTakeNo cap.
-        Return VMLK.Where(Function(x) x.VisionObservationSectionDsc.ToLower.StartsWith(LKFilter.ToLower))
+        Return VMLK.Where(Function(x) x.ID.ToString.ToLower = LKFilter.ToLower)
       Else
         ' Where and Take run lazily, so this Try only catches errors raised while the query is
         ' built. Errors raised while the result is enumerated reach the caller.
