@@ -11,9 +11,9 @@ Public Class LKVisionObservationViewModelCollection
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKVisionObservationViewModel)
         Get
             ' A filter of exactly 36 characters with a hyphen at index 8 bypasses the archive rule
-            ' and the LookupTakeNo cap, returning every description prefix match.
+            ' and the LookupTakeNo cap, returning the entry whose ID matches it.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.VisionObservationDsc.ToLower.StartsWith(LKFilter.ToLower))
+                Return VMLK.Where(Function(x) x.ID.ToString.Equals(LKFilter, StringComparison.OrdinalIgnoreCase))
             Else
                 Try
                     If VMLK Is Nothing Then
