@@ -67,7 +67,7 @@ Public Class LKVisionPeriodViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim fn = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-        fn.LookupChanged("")
+        fn?.LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
