@@ -14,6 +14,7 @@ Public Class LKVisionWorkflowItemViewModelCollection
             ' identifier. It matches LKID exactly by string, so it must equal Guid.ToString()
             ' output.
             If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
+                If Me.VMLK Is Nothing Then Return Nothing
                 Return Me.VMLK.Where(Function(x As LKVisionWorkflowItemViewModel) x.ID.ToString() = Me.LKFilter)
             Else
                 Try
