@@ -77,7 +77,7 @@ Public Class LKVisionWorkflowViewModelCollection
 
 #Region "Functions"
   Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
-    VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
+    VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault?.LookupChanged("")
   End Sub
 #End Region
 
