@@ -109,10 +109,10 @@ Public Class LKWorkingTimeViewModel
 
 	Public ReadOnly Property AsFrom() As Date Implements ILKWorkingTimeViewModel.AsFrom
 		Get
-			' The string is converted with CDate, so it is parsed each time this fallback is
-			' reached.
+			' The fallback date is built from its year, month and day, so it does not depend
+			' on the current culture.
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			Return Me.LKWorkingTimeModel.AsFrom
 		End Get
