@@ -8,9 +8,10 @@ Public Class LKWorkingTimeViewModelCollection
   Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKWorkingTimeViewModel)
     Get
       ' A 36-character filter with "-" at position 8 is taken as a GUID. This branch is outside
-      ' the Try, so text of that shape that fails Guid.Parse throws.
-      If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-        Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
+      ' the Try, so text of that shape that is not a valid GUID goes to the normal filter instead.
+      Dim FilterID As Guid
+      If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, FilterID) Then
+        Return VMLK.Where(Function(x) x.ID = FilterID)
       Else
         Try
           If VMLK Is Nothing Then
