@@ -25,6 +25,7 @@ Public Class LibraryViewModel
 
     Private m_MinimalDisplay As Boolean
     Private _CurrentLibraryItemLogModel As LibraryItemLogModel = New LibraryItemLogModel
+    Private m_LoggedTitle As OnlineResourceTitle
 
 #End Region
 
@@ -103,9 +104,11 @@ Public Class LibraryViewModel
                 ' setter returns before logging finishes. Failures are reported only through
                 ' DisplayErrorMessage. Logging runs only when ChangePropertyValue reports a
                 ' change.
-                Task.Run(Async Function()
-                             Await LogViewingAsync(value)
-                         End Function)
+                If value IsNot Nothing Then
+                    Task.Run(Async Function()
+                                 Await LogViewingAsync(value)
+                             End Function)
+                End If
             End If
         End Set
     End Property
@@ -364,6 +367,7 @@ Public Class LibraryViewModel
                     Return rr
                 End If
                 CurrentLibraryItemLogModel = rr.Model
+                m_LoggedTitle = OnlineResourceTitle
             End If
         Else
             Dim rr2 = Await (New LibraryItemLogProxy).LogViewing(OnlineResourceTitle.LibraryItemViewModel.LibraryItem, XperiosViewModel.CurrentUserModel.UserID)
@@ -372,9 +376,10 @@ Public Class LibraryViewModel
                 Return rr2
             End If
             CurrentLibraryItemLogModel = rr2.Model
+            m_LoggedTitle = OnlineResourceTitle
         End If
 
-        SelectedTitle.SubmittedRating = False
+        OnlineResourceTitle.SubmittedRating = False
         Return New ServerReplyContext
     End Function
 
@@ -388,6 +393,13 @@ Public Class LibraryViewModel
 
         ' The rating is written to the log from the most recent viewing. The proxy chosen
         ' above must point at the same database that LogViewingAsync used for that log.
+        ' Nothing is written unless that log belongs to this title.
+        If m_LoggedTitle IsNot OnlineResourceTitle Then
+            Dim NotLogged As New ServerReplyContext
+            NotLogged.SetError("Update Library Item Rating", "The viewing of this item has not been logged yet.", "")
+            BaseViewModel.DisplayErrorMessage("Update Library Item Rating", NotLogged.ErrorContext)
+            Return NotLogged
+        End If
         CurrentLibraryItemLogModel.Rating = OnlineResourceTitle.UserRating
         CurrentLibraryItemLogModel.ObjectState = DataEnums.ObjectStateEnum.Edited
         ' UserRating is cleared before the save is attempted, so it is reset even when the
