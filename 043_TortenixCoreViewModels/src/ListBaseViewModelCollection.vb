@@ -348,9 +348,15 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
                                     'and exit..No need to send anything
                                 Catch ex As OperationCanceledException
                                 Catch ex As Exception
+                                    Bootstrapper.PlatformHelper.InvokeUI(
+                                        Sub()
+                                            BaseViewModel.DisplayErrorMessage("Item Selection", ex.Message, True)
+                                        End Sub)
                                 End Try
                             End Function, debounceToken)
                     End SyncLock
+                Else
+                    _latestCurrentListViewModel = Value
                 End If
             End If
         End Set
@@ -1288,7 +1294,11 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
 
                     ' Unlike ProcessCommandAsync, this path invokes CloseAction without asking
                     ' OKToExitAsync first.
-                    CloseAction.Invoke
+                    If CloseAction Is Nothing Then
+                        BaseViewModel.DisplayErrorMessage("Execute Menu", "Using Standard Menu Actions but no Close Action Defined", True)
+                    Else
+                        CloseAction.Invoke
+                    End If
 
                 Case "Help"
 
