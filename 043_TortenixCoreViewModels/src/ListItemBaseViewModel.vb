@@ -141,6 +141,7 @@ Public MustInherit Class ListItemBaseViewModel : Inherits UpdateableViewModel : 
 
     Public Overridable Async Function MenuBarButtonCommandExecuteAsync(Param As String) As Task(Of Boolean)
         ' Guards against a second command starting while one is still running.
+        Dim Started As Boolean = Not ExecutingCommand
         If Not ExecutingCommand Then
             ExecutingCommand = True
             Try
@@ -171,8 +172,11 @@ Public MustInherit Class ListItemBaseViewModel : Inherits UpdateableViewModel : 
             End Try
         End If
 
-        ' Clears the flag after the passed-on branch and after a caught error.
-        ExecutingCommand = False
+        ' Only the call that set the flag clears it, after the passed-on branch and after a
+        ' caught error.
+        If Started Then
+            ExecutingCommand = False
+        End If
         Return True
     End Function
 
