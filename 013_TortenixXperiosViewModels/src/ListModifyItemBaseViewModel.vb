@@ -78,6 +78,7 @@ Public MustInherit Class ListModifyItemBaseViewModel
             Else
                 'Clean up
                 Result = False
+                ItemModelBase = Nothing
                 Modified = False
             End If
 
