@@ -757,18 +757,17 @@ Public Class MarketingListViewModel
     End Function
 
     ''' <summary>
-    ''' Runs the query only on the first visit to the Data tab. The Reading stage blocks a second
-    ''' run from starting while the first is still awaited. After a successful read the stage stays
-    ''' Read, so later tab changes never re-query.
+    ''' Runs the query only on the first visit to the Data tab with a query set. The Reading
+    ''' stage blocks a second run from starting while the first is still awaited. After a
+    ''' successful read the stage stays Read, so later tab changes never re-query.
     ''' </summary>
     Public Overrides Async Function TabIndexChangedAsync(NewTabIndex As Integer) As Task
         Select Case NewTabIndex
             Case TabIndexEnum.Data
-                If Me.DataStage = DataStageEnum.NotRead Then
+                If Me.DataStage = DataStageEnum.NotRead AndAlso Not Me.QueryID_QueryLK Is Nothing Then
                     Me.DataStage = DataStageEnum.Reading
                     Using DP = New DataProxy.SQLManagerProxy
-                        ' Uses QueryID_QueryLK.QuerySQL, so the selected query lookup must already
-                        ' be set by LoadQueryListAsync before the Data tab is opened.
+                        ' Uses QueryID_QueryLK.QuerySQL, set by LoadQueryListAsync.
                         Dim SQL = New SQLCommandModel With {.Commandtext = Me.QueryID_QueryLK.QuerySQL, .isProceedure = False}
                         Dim RC = Await DP.ExecuteSelectQueryAsync(SQL)
                         If RC.Success Then
