@@ -376,6 +376,8 @@ Public Class MessageContentManagerViewModel
 
                     ElseIf LKMessageContentTemplateViewModel.MessageContentTemplateViewModel.MessageContentTemplate <> LKMessageContentTemplateViewModel.EditMessageContentTemplate Then
 
+                        ReplyContext = New ServerReplyContext
+
                         ' The stored record is loaded before the edited text is copied onto
                         ' it, so the save works on a populated model.
                         If LKMessageContentTemplateViewModel.MessageContentTemplateViewModel.ItemModel Is Nothing Then
@@ -453,7 +455,15 @@ Public Class MessageContentManagerViewModel
         ElseIf LKMessageContentTemplateViewModel.MessageContentTemplateViewModel.ItemModel Is Nothing Then
 
             ' The stored record is loaded before the edited text is copied onto it.
-            Await LKMessageContentTemplateViewModel.MessageContentTemplateViewModel.GetItemAsync(0)
+            ReplyContext = Await LKMessageContentTemplateViewModel.MessageContentTemplateViewModel.GetItemAsync(0)
+
+            If ReplyContext.Success = False Then
+
+                DisplayErrorMessage("Save Message Content", ReplyContext.ErrorContext, True, Nothing)
+
+                Return ReplyContext
+
+            End If
 
             LKMessageContentTemplateViewModel.MessageContentTemplateViewModel.MessageContentTemplate = LKMessageContentTemplateViewModel.EditMessageContentTemplate
 
@@ -536,8 +546,8 @@ Public Class MessageContentManagerViewModel
     End Function
 
     ''' <summary>
-    ''' Inside a record card no question is asked and True is returned. Cancel returns False to
-    ''' stop the caller from moving on.
+    ''' Inside a record card no question is asked and True is returned. Cancel, or a failed
+    ''' save, returns False to stop the caller from moving on.
     ''' </summary>
     Public Overrides Async Function UpdateRequiredAsync() As Task(Of Boolean)
 
@@ -560,6 +570,10 @@ Public Class MessageContentManagerViewModel
                         RootViewModel.Modified = False
 
                         RootViewModel.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode
+
+                    Else
+
+                        Return False
 
                     End If
 
@@ -719,13 +733,31 @@ Public Class MessageContentManagerViewModel
 
                 Return New CommandReplyContext(True)
 
-            ' Deleting an override assumes the selected template already has an override view
-            ' model. The tool is shown only while OverrideFound is True. Outside a record card
+            ' When the selected template has no override view model, only the edit is
+            ' discarded. The tool is shown only while OverrideFound is True. Outside a record card
             ' the deletion is saved at once and the editor falls back to the default text.
             ' Inside a record card the record is only marked deleted and its view model is
             ' kept, so that UpdateListAsync finds it through IsDeleted and deletes it when the
             ' card is saved.
             Case "TemplateOverrideDelete"
+
+                If LKMessageContentTemplateViewModel.MessageContentTemplateViewModel Is Nothing Then
+
+                    LKMessageContentTemplateViewModel.EditMessageContentTemplate = LKMessageContentTemplateViewModel.MessageContentTemplate
+
+                    LKMessageContentTemplateViewModel.OverrideFound = False
+
+                    If IsParentARecordCard = False Then
+
+                        RootViewModel.Modified = False
+
+                        RootViewModel.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode
+
+                    End If
+
+                    Return New CommandReplyContext(True)
+
+                End If
 
                 If LKMessageContentTemplateViewModel.MessageContentTemplateViewModel.ItemModel Is Nothing Then
 
