@@ -116,9 +116,8 @@ Partial Public Class MessageContentTemplateViewModel
 
         End While
 
-        ' An empty tag string splits into one empty entry, which only an empty "{}" in the
-        ' content will match below.
-        Dim _ArgList As String() = Me.SubstitutionTags.Split("|")
+        ' An empty tag string gives no entries, so content without placeholders can be saved.
+        Dim _ArgList As String() = If(Me.SubstitutionTags = "", New String() {}, Me.SubstitutionTags.Split("|"))
         For _LoopIndex As Integer = 0 To _ArgList.Count - 1
 
           For _ReverseIndex As Integer = _LoopIndex + 1 To _ArgList.Count - 1
@@ -131,7 +130,7 @@ Partial Public Class MessageContentTemplateViewModel
             End If
           Next
         Next
-        Dim _ValueArgList = Me.SubstitutionValues.Split("|")
+        Dim _ValueArgList As String() = If(_ArgList.Length = 0 AndAlso Me.SubstitutionValues = "", New String() {}, Me.SubstitutionValues.Split("|"))
         ' Tags and values are paired by position, so the counts must be equal.
         If _ArgList.Count <> _ValueArgList.Count Then
           Dim ErrorReply As New ServerReplyContext
