@@ -168,18 +168,20 @@ Partial Public Class NoteOfInterestAreaViewModel
 
         ElseIf ItemModel.WasDeleted Then
             Dim TargetVM As LKNoteOfInterestAreaViewModel = Nothing
-            If LKNoteOfInterestAreaViewModelCollection IsNot Nothing Then
+            If LKNoteOfInterestAreaViewModelCollection IsNot Nothing AndAlso LKNoteOfInterestAreaViewModelCollection.VMLK IsNot Nothing Then
                 ' An entry is matched by FindNoteOfInterestAreaViewModel and removed before the
                 ' delete is sent for sync.
                 TargetVM = LKNoteOfInterestAreaViewModelCollection.VMLK.Where(AddressOf Me.FindNoteOfInterestAreaViewModel).FirstOrDefault
-                Dim TargetLKModel As LKNoteOfInterestAreaModel = TargetVM.LKNoteOfInterestAreaModel
-                LKNoteOfInterestAreaViewModelCollection.VMLK.Remove(TargetVM)
-                ' If the filtered list is empty after removal, the current entry is cleared.
-                ' Otherwise the selection is reset to -1.
-                If LKNoteOfInterestAreaViewModelCollection.VMFilteredLK.Count = 0 Then
-                    Await LKNoteOfInterestAreaViewModelCollection.SetCurrentLKViewModelAsync(Nothing)
-                Else
-                    Await LKNoteOfInterestAreaViewModelCollection.SetSelectedAsync(-1)
+                If TargetVM IsNot Nothing Then
+                    Dim TargetLKModel As LKNoteOfInterestAreaModel = TargetVM.LKNoteOfInterestAreaModel
+                    LKNoteOfInterestAreaViewModelCollection.VMLK.Remove(TargetVM)
+                    ' If the filtered list is empty after removal, the current entry is cleared.
+                    ' Otherwise the selection is reset to -1.
+                    If LKNoteOfInterestAreaViewModelCollection.VMFilteredLK.Count = 0 Then
+                        Await LKNoteOfInterestAreaViewModelCollection.SetCurrentLKViewModelAsync(Nothing)
+                    Else
+                        Await LKNoteOfInterestAreaViewModelCollection.SetSelectedAsync(-1)
+                    End If
                 End If
             End If
 
