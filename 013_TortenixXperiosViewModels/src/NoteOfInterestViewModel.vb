@@ -1725,8 +1725,7 @@ Partial Public Class NoteOfInterestViewModel
             Dim sValue As String = ""
             If UserGetFormattedValue("ContactID_ContactCategory", sValue) Then Return sValue
             ' Only the exact values listed here are named. Any other value, including a sum of two
-            ' listed values such as 3, returns "". Both 1024 and 32768 return "XperiosTeacher", so
-            ' the text cannot be mapped back to a single number.
+            ' listed values such as 3, returns "". Each listed value returns its own name.
             Select Case ContactID_ContactCategory
                 Case 0
                     Return "None"
@@ -1747,7 +1746,7 @@ Partial Public Class NoteOfInterestViewModel
                 Case 32
                     Return "Teacher"
                 Case 32768
-                    Return "XperiosTeacher"
+                    Return "XperiosCustomer"
                 Case 4
                     Return "Crediror"
                 Case 512
