@@ -71,10 +71,13 @@ Public Class OnlineResourceTitle
                 ' zero. A zero rating is never sent.
                 If UserRating > 0 Then
                     ' Fire-and-forget: the setter returns before the update ends. The parent chain
-                    ' is read on a thread-pool thread, so a missing parent or a failed update
-                    ' surfaces in the discarded task, not here.
+                    ' is read on a thread-pool thread. A failed update clears the flag again.
                     Task.Run(Async Function()
-                                 Await Me.ParentOnlineResourceSection.ParentOnlineResourceCategory.ParentOnlineResourceLibrary.ParentOnlineResourceViewModel.UpdateRatingAsync(Me)
+                                 Dim Reply As ServerReplyContext = Await Me.ParentOnlineResourceSection.ParentOnlineResourceCategory.ParentOnlineResourceLibrary.ParentOnlineResourceViewModel.UpdateRatingAsync(Me)
+                                 If Not Reply.Success AndAlso m_SubmittedRating Then
+                                     m_SubmittedRating = False
+                                     RaisePropertyChanged("SubmittedRating")
+                                 End If
                              End Function)
                 End If
             End If
