@@ -738,7 +738,7 @@ Public Class OrganisationWB
                         Dim ContactUpdateReply As ServerReplyContext = Await BusinessTypeProxy.UpdateBusinessTypeModelAsync(NewBusinessTypeModel)
                         If Not (ContactUpdateReply.Success) Then
                             ErrorAction(XperiosLanguage.GetLanguageString("CommitFailedBusiness_Label", "Commit failed at Business type") & " " & ContactUpdateReply.ErrorContext.Message)
-
+                            Return False
                         End If
 
                     Next
@@ -803,10 +803,10 @@ Public Class OrganisationWB
                     Dim NewPrimaryContactModel As New ContactModel With {
                                 .ContactID = Me.ContactID,
                                 .Individual = True,
-                                .FirstName = Me.FirstName,
-                                .LastName = Me.LastName,
+                                .FirstName = Me.PrimaryFirstName,
+                                .LastName = Me.PrimaryLastName,
                                 .Email = Me.Email,
-                                .Mobile1 = Me.Mobile1,
+                                .Mobile1 = Me.PrimaryMobile1,
                                 .Tags = Me.PersonalTags
                     }
 
