@@ -17,6 +17,7 @@ Public Class LKIssueEventAttachmentViewModelCollection : Inherits LKBaseViewMode
                     If GettingData Then
                         Return Nothing
                     Else
+                        GettingData = True
                         Task.Run(AddressOf InitialLoadAsync)
                         Return Nothing
                     End If
@@ -79,6 +80,7 @@ Public Class LKIssueEventAttachmentViewModelCollection : Inherits LKBaseViewMode
         If LKFilter.Length = 36 Then
             If LKFilter.Substring(8, 1) = "-" Then
                 Await LoadLookupItemsAsync("AttachmentID = '" & LKFilter.ToLower.Replace("'", "''") & "'")
+                GettingData = False
                 Exit Function
             End If
         End If
@@ -121,7 +123,7 @@ Public Class LKIssueEventAttachmentViewModelCollection : Inherits LKBaseViewMode
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
         ' -1 selects the first item that is shown and not archived.
         If Index = -1 Then
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ShowItem And Not x.Archive).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK?.Where(Function(x) x.ShowItem And Not x.Archive).FirstOrDefault)
         Else
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))
         End If
