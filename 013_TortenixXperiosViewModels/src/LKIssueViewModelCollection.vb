@@ -12,6 +12,7 @@ Public Class LKIssueViewModelCollection : Inherits LKBaseViewModelCollection
                     ' Loading runs in the background and the getter returns Nothing for now.
                     ' LoadLookupItemsAsync later raises the VMFilteredLK change so the view reads
                     ' it again.
+                    Me.GettingData = True
                     Task.Run(Async Function()
                                  ' A 36-character filter with a dash at position 8 is treated as a
                                  ' GUID and matched exactly by ID. Anything else is a summary
@@ -20,6 +21,7 @@ Public Class LKIssueViewModelCollection : Inherits LKBaseViewModelCollection
                                      ' Single quotes are doubled so the filter stays inside the
                                      ' SQL string literal.
                                      Await Me.LoadLookupItemsAsync("IssueID = '" & Me.LKFilter.ToLower.Replace("'", "''") & "'")
+                                     Me.GettingData = False
                                  Else
                                      If Await Me.LoadLargeTableLKRecordsAsync() = False Then
                                          ' The summary prefix search runs only from three
@@ -109,7 +111,7 @@ Public Class LKIssueViewModelCollection : Inherits LKBaseViewModelCollection
         If Index = -1 Then
             ' Index -1 picks the entry whose ID equals Settings.DefaultSQLGuid. If none is shown,
             ' Nothing is passed.
-            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(l) l.ID = Settings.DefaultSQLGuid).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK?.Where(Function(l) l.ID = Settings.DefaultSQLGuid).FirstOrDefault)
         Else
             Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))
         End If
