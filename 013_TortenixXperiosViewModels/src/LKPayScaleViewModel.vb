@@ -10,10 +10,11 @@ Public Class LKPayScaleViewModelCollection
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKPayScaleViewModel)
         Get
 
-            ' A 36-character filter with a hyphen at position 8 is taken as a GUID and matched
+            ' A 36-character filter with a hyphen at position 8 that parses as a GUID is matched
             ' by ID alone, so neither the archive filter nor the LookupTakeNo cap applies.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
+            Dim FilterID As Guid
+            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso VMLK IsNot Nothing AndAlso Guid.TryParse(LKFilter, FilterID) Then
+                Return VMLK.Where(Function(x) x.ID = FilterID)
             Else
                 Try
 
