@@ -14,7 +14,8 @@ Public Class LKPersonaViewModelCollection
             ' A 36-character filter with a hyphen at position 8 is taken as an identifier. This
             ' branch skips the archive filter and the LookupTakeNo cap.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return From x In VMLK Where x.PersonaDsc.ToLower.StartsWith(LKFilter.ToLower)
+                If VMLK Is Nothing Then Return Nothing
+                Return From x In VMLK Where x.ID.ToString.Equals(LKFilter, StringComparison.OrdinalIgnoreCase)
             Else
                 Try
                     ' With no loaded list the result is Nothing rather than an empty sequence, so
