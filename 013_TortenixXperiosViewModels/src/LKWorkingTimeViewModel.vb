@@ -213,7 +213,7 @@ Public Class LKWorkingTimeViewModel
 				' In design mode, or before a model is loaded, this returns a fixed date
 				' rather than Nothing. HasValue is therefore True there, so the Formatted text
 				' is filled and Notspecified visibility shows the field.
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.SundayAMStart.HasValue Then
@@ -273,7 +273,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property SundayAMFinish() As Date? Implements ILKWorkingTimeViewModel.SundayAMFinish
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.SundayAMFinish.HasValue Then
@@ -371,7 +371,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property SundayPMStart() As Date? Implements ILKWorkingTimeViewModel.SundayPMStart
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.SundayPMStart.HasValue Then
@@ -427,7 +427,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property SundayPMFinish() As Date? Implements ILKWorkingTimeViewModel.SundayPMFinish
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.SundayPMFinish.HasValue Then
@@ -522,7 +522,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property MondayAMStart() As Date? Implements ILKWorkingTimeViewModel.MondayAMStart
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.MondayAMStart.HasValue Then
@@ -579,7 +579,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property MondayAMFinish() As Date? Implements ILKWorkingTimeViewModel.MondayAMFinish
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.MondayAMFinish.HasValue Then
@@ -675,7 +675,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property MondayPMStart() As Date? Implements ILKWorkingTimeViewModel.MondayPMStart
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.MondayPMStart.HasValue Then
@@ -730,7 +730,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property MondayPMFinish() As Date? Implements ILKWorkingTimeViewModel.MondayPMFinish
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.MondayPMFinish.HasValue Then
@@ -825,7 +825,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property TuesdayAMStart() As Date? Implements ILKWorkingTimeViewModel.TuesdayAMStart
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.TuesdayAMStart.HasValue Then
@@ -881,7 +881,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property TuesdayAMFinish() As Date? Implements ILKWorkingTimeViewModel.TuesdayAMFinish
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.TuesdayAMFinish.HasValue Then
@@ -975,7 +975,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property TuesdayPMStart() As Date? Implements ILKWorkingTimeViewModel.TuesdayPMStart
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.TuesdayPMStart.HasValue Then
@@ -1030,7 +1030,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property TuesdayPMFinish() As Date? Implements ILKWorkingTimeViewModel.TuesdayPMFinish
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.TuesdayPMFinish.HasValue Then
@@ -1125,7 +1125,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property WednesdayAMStart() As Date? Implements ILKWorkingTimeViewModel.WednesdayAMStart
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.WednesdayAMStart.HasValue Then
@@ -1181,7 +1181,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property WednesdayAMFinish() As Date? Implements ILKWorkingTimeViewModel.WednesdayAMFinish
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.WednesdayAMFinish.HasValue Then
@@ -1275,7 +1275,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property WednesdayPMStart() As Date? Implements ILKWorkingTimeViewModel.WednesdayPMStart
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.WednesdayPMStart.HasValue Then
@@ -1330,7 +1330,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property WednesdayPMFinish() As Date? Implements ILKWorkingTimeViewModel.WednesdayPMFinish
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.WednesdayPMFinish.HasValue Then
@@ -1425,7 +1425,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property ThursdayAMStart() As Date? Implements ILKWorkingTimeViewModel.ThursdayAMStart
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.ThursdayAMStart.HasValue Then
@@ -1481,7 +1481,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property ThursdayAMFinish() As Date? Implements ILKWorkingTimeViewModel.ThursdayAMFinish
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.ThursdayAMFinish.HasValue Then
@@ -1575,7 +1575,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property ThursdayPMStart() As Date? Implements ILKWorkingTimeViewModel.ThursdayPMStart
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.ThursdayPMStart.HasValue Then
@@ -1630,7 +1630,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property ThursdayPMFinish() As Date? Implements ILKWorkingTimeViewModel.ThursdayPMFinish
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.ThursdayPMFinish.HasValue Then
@@ -1726,7 +1726,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property FridayAMStart() As Date? Implements ILKWorkingTimeViewModel.FridayAMStart
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.FridayAMStart.HasValue Then
@@ -1782,7 +1782,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property FridayAMFinish() As Date? Implements ILKWorkingTimeViewModel.FridayAMFinish
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.FridayAMFinish.HasValue Then
@@ -1876,7 +1876,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property FridayPMStart() As Date? Implements ILKWorkingTimeViewModel.FridayPMStart
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.FridayPMStart.HasValue Then
@@ -1931,7 +1931,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property FridayPMFinish() As Date? Implements ILKWorkingTimeViewModel.FridayPMFinish
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.FridayPMFinish.HasValue Then
@@ -2026,7 +2026,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property SaturdayAMStart() As Date? Implements ILKWorkingTimeViewModel.SaturdayAMStart
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.SaturdayAMStart.HasValue Then
@@ -2082,7 +2082,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property SaturdayAMFinish() As Date? Implements ILKWorkingTimeViewModel.SaturdayAMFinish
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.SaturdayAMFinish.HasValue Then
@@ -2176,7 +2176,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property SaturdayPMStart() As Date? Implements ILKWorkingTimeViewModel.SaturdayPMStart
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.SaturdayPMStart.HasValue Then
@@ -2231,7 +2231,7 @@ Public Class LKWorkingTimeViewModel
 	Public ReadOnly Property SaturdayPMFinish() As Date? Implements ILKWorkingTimeViewModel.SaturdayPMFinish
 		Get
 			If Bootstrapper.IsDesignMode OrElse Me.LKWorkingTimeModel Is Nothing Then
-				Return CDate("01-Jan-2000")
+				Return New Date(2000, 1, 1)
 			End If
 			If Me.LKWorkingTimeModel IsNot Nothing Then
 				If Me.LKWorkingTimeModel.SaturdayPMFinish.HasValue Then
