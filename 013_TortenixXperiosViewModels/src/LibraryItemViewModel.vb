@@ -2024,12 +2024,13 @@ Partial Public Class LibraryItemViewModel
         ElseIf ItemModel.WasDeleted Then
 
             Dim RemoveLK As LKLibraryItemViewModel = Nothing
-            If Not LKLibraryItemViewModelCollection Is Nothing Then
+            If Not LKLibraryItemViewModelCollection Is Nothing AndAlso
+                    Not LKLibraryItemViewModelCollection.VMLK Is Nothing Then
                 'Remove LK from List, set New current, Mark Deleted
                 RemoveLK = LKLibraryItemViewModelCollection.VMLK.
                                 Where(Function(x) x.ID = LibraryItem).
                                 FirstOrDefault
-                Dim LKObject As LKLibraryItemModel = RemoveLK.LKLibraryItemModel
+                Dim LKObject As LKLibraryItemModel = RemoveLK?.LKLibraryItemModel
                 ' The entry is removed before a new selection is made. An empty filtered list
                 ' clears the current item, and otherwise the selection is reset with -1.
                 LKLibraryItemViewModelCollection.VMLK.Remove(RemoveLK)
@@ -2123,7 +2124,7 @@ Partial Public Class LibraryItemViewModel
             Dim SReply As New ServerReplyContext()
             SReply.SetError("Validation", "You have specified this resource is a Link Resource but not specified the Link", "")
             Return SReply
-        ElseIf (LibraryItemType = 2 OrElse LibraryItemType = 2) AndAlso Not ResourceHasChanged Then
+        ElseIf (LibraryItemType = 2 OrElse (LibraryItemType = 1 AndAlso ObjectState = DataEnums.ObjectStateEnum.Added)) AndAlso Not ResourceHasChanged Then
             Dim SReply As New ServerReplyContext()
             SReply.SetError("Validation", "You have specified this resource is a uploaded but have not uploaded a file", "")
             Return SReply
