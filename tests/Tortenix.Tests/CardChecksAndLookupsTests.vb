@@ -4,10 +4,10 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
-' The consultation event's save check, the ledger adjustment's load, the study member's save, the
-' journal's invoice lookup, the membership's invitation lookup, the membership's fee reaching its
-' card and the group card's delete, each run from 013's view models against the data server's
-' stand-in with the customer's database picked.
+' The consultation event's and the message content template's save checks, the ledger adjustment's
+' load, the study member's save, the journal's invoice lookup, the membership's invitation lookup,
+' the membership's fee reaching its card and the group card's delete, each run from 013's view
+' models against the data server's stand-in with the customer's database picked.
 <Collection("LocalDatabase")>
 Public Class CardChecksAndLookupsTests
     Inherits XperiosStandInTests
@@ -43,6 +43,29 @@ Public Class CardChecksAndLookupsTests
         Using Proxy As New ConsultationEventProxy
             Assert.Equal("Parents' evening", (Await Proxy.GetConsultationEventModelAsync(Card.ConsultationEvent, 0)).Model.ConsultationEventDsc)
         End Using
+    End Function
+
+    ''' <summary>
+    ''' A new message content template (a Notification, as added) whose content holds no {tag}, with no
+    ''' substitution tags or values: its save goes through.
+    ''' </summary>
+    <Fact>
+    Public Async Function MessageContentTemplateWithNoPlaceholdersSaves() As Task
+        Await PickDatabaseAsync()
+        Using Proxy As New MessageContentTemplateProxy
+            Assert.True(Proxy.ValidateLocalTable().Success)
+        End Using
+        XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel = New DisplayContainerViewModel
+        Dim Card As New MessageContentTemplateViewModel(Nothing, Nothing)
+        Assert.True((Await Card.ProcessCommandAsync("AddRecord")).CommandProcessed)
+        Card.MessageContentTemplateDsc = "Term dates"
+        Card.MessageContentTemplate = "Lessons resume on Monday."
+        Card.SubstitutionTags = ""
+        Card.SubstitutionValues = ""
+
+        Dim Saved = Await Card.ProcessCommandAsync("SaveRecord")
+
+        Assert.True(Saved.Success, Saved.ErrorContext?.Message)
     End Function
 
     <Fact>
