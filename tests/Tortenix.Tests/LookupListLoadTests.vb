@@ -7,7 +7,7 @@ Imports Xunit
 ''' <summary>
 ''' A lookup list whose table holds a row, opened from the menu of the console started
 ''' against the data server's stand-in (stubs/DataServer), loads with nothing current; a loaded
-''' list shows its rows while no filter is typed.
+''' list shows its rows while no filter is typed, and the row whose ID is its filter.
 ''' </summary>
 <Collection("LocalDatabase")>
 Public Class LookupListLoadTests
@@ -58,6 +58,21 @@ Public Class LookupListLoadTests
             New LKErrorLogViewModel With {.LKErrorLogModel = New LKErrorLogModel With {.ErrorLogDsc = "Printer offline", .DateTimeStamp = New Date(2026, 3, 2, 9, 0, 0)}}}
 
         Assert.Equal({"Printer offline", "Sync failed"}, List.VMFilteredLK?.Select(Function(x) x.ErrorLogDsc))
+    End Sub
+
+    ''' <summary>
+    ''' Gender's list with two genders loaded and the second one's ID as its filter shows that gender alone.
+    ''' </summary>
+    <Fact>
+    Public Sub GenderListFilteredByAGendersIDShowsThatGender()
+        Dim Second = Guid.NewGuid
+        Dim List As New LKGenderViewModelCollection
+        List.VMLK = New Collections.ObjectModel.ObservableCollection(Of LKGenderViewModel) From {
+            New LKGenderViewModel With {.LKGenderModel = New LKGenderModel With {.Gender = Guid.NewGuid, .GenderDsc = "Female"}},
+            New LKGenderViewModel With {.LKGenderModel = New LKGenderModel With {.Gender = Second, .GenderDsc = "Male"}}}
+        List.LKFilter = Second.ToString
+
+        Assert.Equal({"Male"}, List.VMFilteredLK?.Select(Function(x) x.GenderDsc))
     End Sub
 
 End Class
