@@ -7,7 +7,8 @@ Imports Xunit
 ''' <summary>
 ''' A lookup list whose table holds a row, opened from the menu of the console started
 ''' against the data server's stand-in (stubs/DataServer), loads with nothing current; a loaded
-''' list shows its rows while no filter is typed, and the row whose ID is its filter.
+''' list shows its rows while no filter is typed, the row whose ID is its filter, and no archived
+''' row while archived rows are not shown.
 ''' </summary>
 <Collection("LocalDatabase")>
 Public Class LookupListLoadTests
@@ -73,6 +74,26 @@ Public Class LookupListLoadTests
         List.LKFilter = Second.ToString
 
         Assert.Equal({"Male"}, List.VMFilteredLK?.Select(Function(x) x.GenderDsc))
+    End Sub
+
+    ''' <summary>
+    ''' School's list with a live and an archived school loaded, archived rows not shown, and a filter
+    ''' both names start with: it shows the live school alone.
+    ''' </summary>
+    <Fact>
+    Public Sub SchoolListFilteredWithoutArchiveShowsOnlyTheLiveSchool()
+        Dim IncludeArchive = XperiosViewModel.IncludeArchive
+        Try
+            XperiosViewModel.IncludeArchive = False
+            Dim List As New LKSchoolViewModelCollection With {.LKFilter = "Oak"}
+            List.VMLK = New Collections.ObjectModel.ObservableCollection(Of LKSchoolViewModel) From {
+                New LKSchoolViewModel With {.LKSchoolModel = New LKSchoolModel With {.SchoolID = Guid.NewGuid, .ContactName = "Oakfield Primary"}},
+                New LKSchoolViewModel With {.LKSchoolModel = New LKSchoolModel With {.SchoolID = Guid.NewGuid, .ContactName = "Oak Lane School", .Archive = True}}}
+
+            Assert.Equal({"Oakfield Primary"}, List.VMFilteredLK?.Select(Function(x) x.ContactName))
+        Finally
+            XperiosViewModel.IncludeArchive = IncludeArchive
+        End Try
     End Sub
 
 End Class
