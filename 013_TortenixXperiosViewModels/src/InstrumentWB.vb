@@ -1054,9 +1054,9 @@ Public Class InstrumentWB
                 ' Invoices use the same batching of 100 as resource types, including a possibly
                 ' empty last batch.
                 Dim ss = CreateSubLists(Invoices, 100)
-                ProgressAction.Invoke(Invoices.Count, 0, "Invoices")
                 For Each ItemList In ss
                     Dim sList As New List(Of DLInvoiceModel)
+                    If ItemList Is ss(0) Then ProgressAction.Invoke(Invoices.Count, 0, "Invoices")
                     For Each en As ImportInvoice In ItemList
                         ProgressAction.Invoke(0, -1, "")
                         Dim item As New DLInvoiceModel With {.TransID = en.TransID, .TransDate = en.TransDate, .Debtor = en.Debtor, .Status = en.Status, .InvoiceHeading = en.InvoiceHeading,

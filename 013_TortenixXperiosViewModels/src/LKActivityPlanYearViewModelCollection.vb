@@ -25,6 +25,7 @@ Public Class LKActivityPlanYearViewModelCollection
                                 ' as an ID, so only the exact item is loaded. It is lowercased
                                 ' and single quotes are doubled to keep the predicate valid.
                                 Await LoadLookupItemsAsync($"ActivityPlanYear = '{LKFilter.ToLower().Replace("'", "''")}'")
+                                GettingData = False
                             Else
                                 Dim isLargeTable As Boolean = Await LoadLargeTableLKRecordsAsync()
                                 ' Typed text shorter than 3 characters loads nothing here,
@@ -34,9 +35,9 @@ Public Class LKActivityPlanYearViewModelCollection
                                     'AND THE LOAD EVERYTHING...
                                     Await LoadLookupItemsAsync($"ActivityPlan like '{LKFilter.Replace("'", "''")}%'")
                                 End If
-                            End If
 
-                            GettingData = False
+                                GettingData = False
+                            End If
                         End Function)
 
                     ' The list stays Nothing until the load finishes. The load assigns VMLK

@@ -22,6 +22,7 @@ Public Class LKAuditionApplicantViewModelCollection
                                  ' a'b becomes a''b.
                                  If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                                      Await LoadLookupItemsAsync("AuditionApplicant = '" & LKFilter.ToLower.Replace("'", "''") & "'")
+                                     GettingData = False
                                  Else
                                      ' The prefix search runs only when the large-table load
                                      ' returns False, and only for filters of at least 3
@@ -29,8 +30,8 @@ Public Class LKAuditionApplicantViewModelCollection
                                      If Await LoadLargeTableLKRecordsAsync() = False AndAlso LKFilter.Length >= 3 Then
                                          Await LoadLookupItemsAsync("Audition like '" & LKFilter.Replace("'", "''") & "%'")
                                      End If
+                                     GettingData = False
                                  End If
-                                 GettingData = False
                              End Function)
                     Return Nothing
                 End If

@@ -24,6 +24,7 @@ Public Class LKAuditionItemViewModelCollection
                                      ' identifier, lowercased, instead of by name prefix.
                                      If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                                          Await LoadLookupItemsAsync("AuditionItem = '" & LKFilter.ToLower.Replace("'", "''") & "'")
+                                         GettingData = False
                                      Else
                                          If Await LoadLargeTableLKRecordsAsync() = False Then
                                              ' The prefix search runs only when the large-table
@@ -36,8 +37,8 @@ Public Class LKAuditionItemViewModelCollection
                                                  Await LoadLookupItemsAsync("AuditionItemDsc like '" & LKFilter.Replace("'", "''") & "%'")
                                              End If
                                          End If
+                                         GettingData = False
                                      End If
-                                     GettingData = False
                                  End Function) 'Fire and forget for now 
                         Return Nothing
                     End If

@@ -24,14 +24,15 @@ Public Class LKAuditionTimeSlotViewModelCollection : Inherits LKBaseViewModelCol
                                          ' Single quotes are doubled so the filter text stays
                                          ' inside the quoted predicate literal.
                                          Await LoadLookupItemsAsync("AuditionTimeSlot = '" & LKFilter.ToLower().Replace("'", "''") & "'")
+                                         GettingData = False
                                      Else
                                          ' A prefix search runs only if the large-table load
                                          ' returns False and at least three characters are typed.
                                          If Not Await LoadLargeTableLKRecordsAsync() AndAlso LKFilter.Length >= 3 Then
                                              Await LoadLookupItemsAsync("Audition like '" & LKFilter.Replace("'", "''") & "%'")
                                          End If
+                                         GettingData = False
                                      End If
-                                     GettingData = False
                                  End Function)
                     End If
 

@@ -29,6 +29,7 @@ Public Class LKContactActivityAttachmentViewModelCollection
                                  ' quotes are doubled before the text goes into the predicate.
                                  If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                                      Await LoadLookupItemsAsync("ContactActivityAttachment = '" & LKFilter.ToLower.Replace("'", "''") & "'")
+                                     GettingData = False
                                  Else
                                      ' A name-prefix search runs only when the large-table
                                      ' load returns False and the filter has at least three
@@ -36,8 +37,8 @@ Public Class LKContactActivityAttachmentViewModelCollection
                                      If Not Await LoadLargeTableLKRecordsAsync() AndAlso LKFilter.Length >= 3 Then
                                          Await LoadLookupItemsAsync("AttachmentName like '" & LKFilter.Replace("'", "''") & "%'")
                                      End If
+                                     GettingData = False
                                  End If
-                                 GettingData = False
                              End Function)
 
                     ' Loading runs in the background, so this read returns Nothing. The list

@@ -26,6 +26,7 @@ Public Class LKContactViewModelCollection
                                                  Await LoadLookupItemsAsync("ContactName like '" & LKFilter.Replace("'", "''") & "%'")
                                              End If
                                          End If
+                                         GettingData = False
                                      End If
                                  Finally
                                      GettingData = False

@@ -21,6 +21,7 @@ Public Class LKCustomerAssociationViewModelCollection
                                                  ' quotes are doubled for the predicate.
                                                  If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
                                                      Await Me.LoadLookupItemsAsync("CustomerAssociation = '" & Me.LKFilter.ToLower.Replace("'", "''") & "'")
+                                                     Me.GettingData = False
                                                  Else
                                                      ' A customer-code prefix search runs only when the
                                                      ' large-table load returns False and the filter has
@@ -29,8 +30,8 @@ Public Class LKCustomerAssociationViewModelCollection
                                                      If Not (Await Me.LoadLargeTableLKRecordsAsync()) AndAlso Me.LKFilter.Length >= 3 Then
                                                          Await Me.LoadLookupItemsAsync("CustomerID like '" & Me.LKFilter.Replace("'", "''") & "%'")
                                                      End If
+                                                     Me.GettingData = False
                                                  End If
-                                                 Me.GettingData = False
                                              End Function)
                     End If
                     ' While VMLK is Nothing the list is empty. Entries appear once the load sets

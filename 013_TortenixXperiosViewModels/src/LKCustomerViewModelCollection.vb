@@ -28,6 +28,7 @@ Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKCustomerViewModel)
                                  ' quotes doubled.
                                  If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
                                      Await LoadLookupItemsAsync("CustomerID = '" & Me.LKFilter.ToLower.Replace("'", "''") & "'")
+                                     Me.GettingData = False
                                  Else
                                      'Depending on type of filter and filter string, load only those records
                                      Dim LoadedPKRecord As Boolean = Await LoadLargeTableLKRecordsAsync()
@@ -38,8 +39,8 @@ Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKCustomerViewModel)
                                              Await LoadLookupItemsAsync("CustomerNo like '" & Me.LKFilter.Replace("'", "''") & "%'")
                                          End If
                                      End If
+                                     Me.GettingData = False
                                  End If
-                                 Me.GettingData = False
                              End Function)
                     ' Callers get Nothing while loading, and LoadLookupItemsAsync raises
                     ' PropertyChanged for VMFilteredLK afterwards so bindings read it again.

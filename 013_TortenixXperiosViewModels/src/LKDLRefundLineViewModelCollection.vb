@@ -23,6 +23,7 @@ Public Class LKDLRefundLineViewModelCollection
                                  ' lowercased.
                                  If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                                      Await LoadLookupItemsAsync("TransLineID = '" & LKFilter.ToLower.Replace("'", "''") & "'")
+                                     GettingData = False
                                  Else
                                      ' The prefix search on TransID runs only if
                                      ' LoadLargeTableLKRecordsAsync returns False and the filter
@@ -30,8 +31,8 @@ Public Class LKDLRefundLineViewModelCollection
                                      If Not (Await LoadLargeTableLKRecordsAsync()) AndAlso LKFilter.Length >= 3 Then
                                          Await LoadLookupItemsAsync("TransID like '" & LKFilter.Replace("'", "''") & "%'")
                                      End If
+                                     GettingData = False
                                  End If
-                                 GettingData = False
                              End Function)
                     Return Nothing
                 End If

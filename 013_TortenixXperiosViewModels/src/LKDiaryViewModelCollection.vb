@@ -33,6 +33,7 @@ Inherits LKBaseViewModelCollection
                             ' before it goes into the predicate.
                             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                                 Await LoadLookupItemsAsync("DiaryID = '" & LKFilter.ToLower.Replace("'", "''") & "'")
+                                GettingData = False
                             Else
                                 ' GETALL
                                 If Not Await LoadLargeTableLKRecordsAsync() Then
@@ -43,9 +44,8 @@ Inherits LKBaseViewModelCollection
                                     End If
                                 End If
 
+                                GettingData = False
                             End If
-
-                            GettingData = False
                         End Function)
 
                     Return Nothing

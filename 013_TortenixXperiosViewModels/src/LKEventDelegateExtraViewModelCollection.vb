@@ -61,6 +61,8 @@ Inherits LKBaseViewModelCollection
 
                                                   End If
 
+                                                  GettingData = False
+
                                               End If
 
                                               Finally

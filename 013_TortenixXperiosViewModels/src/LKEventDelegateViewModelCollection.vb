@@ -31,6 +31,7 @@ Public Class LKEventDelegateViewModelCollection
                          If Not (Await LoadLargeTableLKRecordsAsync() OrElse LKFilter.Length < 3) Then
                            Await LoadLookupItemsAsync($"EventID like '{LKFilter.Replace("'", "''")}%'")
                          End If
+                         GettingData = False
                        End If
                      Finally
                        GettingData = False
