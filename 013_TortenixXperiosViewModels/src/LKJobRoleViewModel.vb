@@ -15,9 +15,8 @@ Public Class LKJobRoleViewModelCollection
   Public ReadOnly Property VMFilteredLK() As IEnumerable(Of LKJobRoleViewModel)
     Get
 
-      If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+      If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso VMLK IsNot Nothing Then
         'IDs are allowed as filters. Perform ID based filtering (without take restriction)
-        If VMLK Is Nothing Then Return Nothing
         Return VMLK.Where(Function(x) x.ID.ToString.StartsWith(LKFilter, StringComparison.OrdinalIgnoreCase))
       Else
         Try

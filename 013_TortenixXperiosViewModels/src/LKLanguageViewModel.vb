@@ -19,8 +19,7 @@ Public Class LKLanguageViewModelCollection
         Get
             ' A 36-character filter with a hyphen at position 9 is treated as GUID-shaped text.
             ' This branch skips the archive filter and the LookupTakeNo cap.
-            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
-                If Me.VMLK Is Nothing Then Return Nothing
+            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" AndAlso Me.VMLK IsNot Nothing Then
                 Return Me.VMLK.Where(Function(x) x.ID.ToString.ToLower = Me.LKFilter.ToLower)
             Else
                 Try

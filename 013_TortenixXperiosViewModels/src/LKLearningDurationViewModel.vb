@@ -58,8 +58,8 @@ Public Class LKLearningDurationViewModelCollection
       ' A 36-character filter with a dash at index 8 has the shape of a Guid string. This branch
       ' matches by the entry ID text, but it applies no archive filter and no
       ' LookupTakeNo limit.
-      If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-        Return If(VMLK Is Nothing, Nothing, (From x In VMLK Where x.ID.ToString.Equals(LKFilter, StringComparison.OrdinalIgnoreCase)))
+      If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso VMLK IsNot Nothing Then
+        Return (From x In VMLK Where x.ID.ToString.Equals(LKFilter, StringComparison.OrdinalIgnoreCase))
       Else
         ' The queries are lazy, so this Try only covers building them. Exceptions raised later,
         ' while the caller enumerates, are not caught here.

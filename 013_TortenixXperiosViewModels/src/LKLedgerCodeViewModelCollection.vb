@@ -57,8 +57,7 @@ Public Class LKLedgerCodeViewModelCollection
       Dim filterId As Guid
       ' A 36-character filter with a hyphen at position 8 that parses as a GUID in text form is
       ' matched by ID. This path applies neither the archive filter nor the LookupTakeNo limit.
-      If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, filterId) Then
-        If VMLK Is Nothing Then Return Nothing
+      If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(LKFilter, filterId) AndAlso VMLK IsNot Nothing Then
         list = VMLK.Where(Function(x) x.ID = filterId)
       Else
         Try

@@ -13,8 +13,7 @@ Public Class LKPersonaViewModelCollection
         Get
             ' A 36-character filter with a hyphen at position 8 is taken as an identifier. This
             ' branch skips the archive filter and the LookupTakeNo cap.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                If VMLK Is Nothing Then Return Nothing
+            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso VMLK IsNot Nothing Then
                 Return From x In VMLK Where x.ID.ToString.Equals(LKFilter, StringComparison.OrdinalIgnoreCase)
             Else
                 Try

@@ -15,12 +15,11 @@ Public Class LKProspectusItemViewModelCollection : Inherits LKBaseViewModelColle
     Public ReadOnly Property VMFilteredLK() As IEnumerable(Of LKProspectusItemViewModel)
         Get
             Dim result As IEnumerable(Of LKProspectusItemViewModel) = Nothing
-            If VMLK Is Nothing Then Return Nothing
 
             ' A 36-character filter with a hyphen at position 8 is taken as a record
             ' identifier in text form and matched exactly against LookupGuid, bypassing text
             ' filtering.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 result = From v In VMLK
                          Where v.ID = Guid.Parse(LKFilter)
             Else

@@ -21,8 +21,7 @@ Public Class LKProspectusViewModelCollection
             ' A 36-character filter with a dash at index 8 has the layout of a GUID string. This
             ' branch matches the entry ID, but skips the archive filter and the
             ' LookupTakeNo limit.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                If VMLK Is Nothing Then Return Nothing
+            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso VMLK IsNot Nothing Then
                 Return (From x In VMLK Where x.ID.ToString.ToLower = LKFilter.ToLower)
             Else
                 ' Any exception ends filtering with Nothing rather than a partial list, so

@@ -20,8 +20,7 @@ Public Class LKRegisterKeyViewModelCollection
             ' A 36-character filter with a hyphen at index 8 has the hyphenated GUID text
             ' layout (8-4-4-4-12). This branch skips both the archive check and the
             ' LookupTakeNo cap.
-            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
-                If Me.VMLK Is Nothing Then Return Nothing
+            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" AndAlso Me.VMLK IsNot Nothing Then
                 ' ToLower uses the current culture on both sides, so matching ignores case.
                 Return VMLK.Where(Function(x) x.RegisterKeyDsc.ToLower.StartsWith(LKFilter.ToLower))
             Else

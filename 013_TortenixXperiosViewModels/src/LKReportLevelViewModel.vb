@@ -19,8 +19,7 @@ Public Class LKReportLevelViewModelCollection
             ' A 36-character filter with a hyphen at index 8 has the shape of a Guid in its
             ' default "D" format, so it is matched exactly against item IDs. This branch
             ' ignores the archive setting and the take limit.
-            If VMLK Is Nothing Then Return Nothing
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 Return VMLK.Where(Function(x) x.ID.ToString = LKFilter)
             End If
             Try

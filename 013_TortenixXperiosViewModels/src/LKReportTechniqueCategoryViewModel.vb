@@ -16,8 +16,7 @@ Public Class LKReportTechniqueCategoryViewModelCollection
             ' A filter of 36 characters with a hyphen at index 8 is taken as GUID text. This
             ' branch matches by ID only: it skips the archive filter, the
             ' LookupTakeNo limit and the Try block.
-            If (LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-") Then 'daca e id
-                If VMLK Is Nothing Then Return Nothing
+            If (LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso VMLK IsNot Nothing) Then 'daca e id
                 Return VMLK.Where(Function(x) (x.ID.ToString().Equals(LKFilter, StringComparison.OrdinalIgnoreCase)))
             Else
                 Try

@@ -13,8 +13,7 @@ Public Class LKRequestConnectionViewModelCollection
     Get
       ' A 36-character filter with a dash at index 8 is treated as a full identifier. It matches
       ' ObjectID by prefix, ignoring case, and skips the archive and size limits.
-      If VMLK Is Nothing Then Return Nothing
-      If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
+      If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
         Return VMLK.Where(Function(x) x.ID.ToString.ToLower.StartsWith(LKFilter.ToLower))
       Else
         Try

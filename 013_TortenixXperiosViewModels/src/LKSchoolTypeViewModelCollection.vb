@@ -10,8 +10,7 @@ Public Class LKSchoolTypeViewModelCollection
             ' A filter of 36 characters with a dash at index 8 is taken as a record ID. It matches
             ' ID text ignoring case, and it skips both the archive filter and the LookupTakeNo
             ' cap.
-            If VMLK Is Nothing Then Return Nothing
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then ' look for a GUID
+            If VMLK IsNot Nothing AndAlso LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then ' look for a GUID
                 Return From lk In VMLK Where lk.ID.ToString.ToLower = LKFilter.ToLower
             End If
             Try

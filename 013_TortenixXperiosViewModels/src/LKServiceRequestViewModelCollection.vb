@@ -15,8 +15,7 @@ Public Class LKServiceRequestViewModelCollection
             ' A 36-character filter with a hyphen at position 8 is taken as a full request ID in
             ' the default Guid text form, and only the request whose ID text equals it is
             ' returned.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                If VMLK Is Nothing Then Return Nothing
+            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso VMLK IsNot Nothing Then
                 Return VMLK.Where(Function(x) x.ID.ToString = LKFilter)
             Else
                 Try

@@ -17,10 +17,7 @@ Public Class LKTeacherPayScaleViewModelCollection
             ' A 36-character filter with a hyphen at index 8 that parses as a Guid is treated as
             ' a record ID and matched exactly. The Guid is parsed once, before filtering.
             Dim tmpFilterID As Guid
-            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(Me.LKFilter, tmpFilterID) Then
-                If (VMLK Is Nothing) Then
-                    Return Nothing
-                End If
+            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" AndAlso Guid.TryParse(Me.LKFilter, tmpFilterID) AndAlso Me.VMLK IsNot Nothing Then
                 Return VMLK.Where(Function(x) x.ID = tmpFilterID)
             Else
                 Try

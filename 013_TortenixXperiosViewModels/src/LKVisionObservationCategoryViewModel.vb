@@ -11,8 +11,8 @@ Public Class LKVisionObservationCategoryViewModelCollection
             ' A 36-character filter with "-" at position 8 has the shape of a GUID string. Such
             ' text skips GetFilteredLKList, the archive rule and the LookupTakeNo cap, and is only
             ' prefix-matched against the description.
-            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                If VMLK Is Nothing Then Return Nothing
+            If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" AndAlso VMLK IsNot Nothing Then
+
                 Return VMLK.Where(Function(x) _
                    x.VisionObservationCategoryDsc.ToLower().StartsWith(LKFilter.ToLower()))
 

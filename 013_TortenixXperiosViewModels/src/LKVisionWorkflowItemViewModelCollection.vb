@@ -13,8 +13,7 @@ Public Class LKVisionWorkflowItemViewModelCollection
             ' A 36-character filter with a dash at index 8 is taken as a pasted item
             ' identifier. It matches LKID exactly by string, so it must equal Guid.ToString()
             ' output.
-            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
-                If Me.VMLK Is Nothing Then Return Nothing
+            If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" AndAlso Me.VMLK IsNot Nothing Then
                 Return Me.VMLK.Where(Function(x As LKVisionWorkflowItemViewModel) x.ID.ToString() = Me.LKFilter)
             Else
                 Try
