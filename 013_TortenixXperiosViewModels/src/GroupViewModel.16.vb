@@ -115,9 +115,7 @@ Partial Public Class GroupViewModel
 
           Me.PupilActivityLoaded = True
 
-          Dim _ser As ServerReplyContext = Await LoadGroupMembersAsync()
-
-          If Not _ser.Success Then Me.PupilActivityLoaded = False : DisplayErrorMessage("Load Members", _ser.ErrorContext, True, Nothing)
+          Await LoadGroupMembersAsync()
 
           Me.PupilActivityViewModelCollection.RefreshCollectionList(SetCurrentRecordEnum.KeepCurrent)
 
@@ -135,9 +133,7 @@ Partial Public Class GroupViewModel
 
           Me.PupilActivityLoaded = True
 
-          Dim _ser As ServerReplyContext = Await LoadGroupMembersAsync()
-
-          If Not _ser.Success Then Me.PupilActivityLoaded = False : DisplayErrorMessage("Load Members", _ser.ErrorContext, True, Nothing)
+          Await LoadGroupMembersAsync()
 
           Me.PupilActivityViewModelCollection.OnPupilActivityListTab = True
 

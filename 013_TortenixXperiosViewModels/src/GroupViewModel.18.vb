@@ -25,7 +25,10 @@ Partial Public Class GroupViewModel
         PupilActivityViewModelCollection.FilteredAcademicYear = AvailableAcademicYearLK.Where(Function(x) x.AcademicYearNo = XperiosViewModel.CurrentAcademicYearNo).FirstOrDefault
 
         'lookups for Combos filters etc, put in own method
-        Return Await PupilActivityViewModelCollection.LoadMembersLookupByGroupAsync(Me.GroupID)
+        Dim _ser As ServerReplyContext = Await PupilActivityViewModelCollection.LoadMembersLookupByGroupAsync(Me.GroupID)
+        ' A failed load lets the next visit to an activity tab try again.
+        If Not _ser.Success Then Me.PupilActivityLoaded = False : DisplayErrorMessage("Load Members", _ser.ErrorContext, True, Nothing)
+        Return _ser
 
 
     End Function
