@@ -765,7 +765,7 @@ Public Class PaymentScheduleLineViewModelCollection
 
   Public Async Function LoadLookupPaymentScheduleLinesAsync(PaymentSchedule As Guid) As Task(Of ServerReplyContext)
 
-    Dim PaymentScheduleLineProxy = New DataProxy.PaymentScheduleLineProxy
+    Dim PaymentScheduleLineProxy = New DataProxy.PaymentScheduleLineProxy(UseMaster:=Me.UseMaster)
 
     ' The predicate matches lines on the schedule's key as text. VmList is cleared only when the
     ' lookup succeeds.
