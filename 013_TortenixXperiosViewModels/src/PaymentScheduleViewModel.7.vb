@@ -110,7 +110,7 @@ Partial Public Class PaymentScheduleViewModel
             Return PaymentScheduleLineViewModelCollection.VmList.
                 Where(Function(x) x.Status <> "P").
                 OrderBy(Function(x) x.ScheduleDate).
-                FirstOrDefault.Status
+                FirstOrDefault?.Status
         End Get
     End Property
 
