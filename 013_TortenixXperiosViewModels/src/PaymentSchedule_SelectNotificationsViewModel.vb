@@ -927,11 +927,12 @@ Public Class PaymentSchedule_SelectNotificationsViewModel
 			If Not value Then
 				InvoiceTransID = Nothing
 			Else
-				InvoiceTransID = Nothing
+				' Ticking keeps the stored link; only an empty box stays empty.
+				If Not InvoiceTransID.HasValue Then InvoiceTransID = Nothing
 			End If
 			' These notifications and the PropertyModified entry happen on every set, even
-			' when the checked state stays the same. The InvoiceTransID setter called above
-			' has already flagged the model, the row and an attached list.
+			' when the checked state stays the same. The InvoiceTransID setter, when it runs
+			' above, has already flagged the model, the row and an attached list.
 			RaisePropertyChanged("InvoiceTransID_IsChecked")
 			RaisePropertyChanged("InvoiceTransID_Visible")
 			Me.PropertyModified(Of Boolean)("InvoiceTransID_IsChecked", oldValue, True)
