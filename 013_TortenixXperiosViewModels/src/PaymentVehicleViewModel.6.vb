@@ -903,8 +903,8 @@ Partial Public Class PaymentVehicleViewModel
                 'Force uncheck
                 Me.PaymentScheduleLine1 = Nothing
             Else
-                'Need to set a value
-                Me.PaymentScheduleLine1 = Nothing
+                'Ticking keeps the stored link; only an empty box stays empty
+                If Not Me.PaymentScheduleLine1.HasValue Then Me.PaymentScheduleLine1 = Nothing
             End If
             RaisePropertyChanged("PaymentScheduleLine1_IsChecked")
             RaisePropertyChanged("PaymentScheduleLine1_Visible")
