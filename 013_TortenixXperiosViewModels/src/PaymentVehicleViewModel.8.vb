@@ -104,7 +104,8 @@ Partial Public Class PaymentVehicleViewModel
             If Not value Then
                 PaymentScheduleLine7 = Nothing
             Else
-                PaymentScheduleLine7 = Nothing
+                ' Ticking keeps the stored link; only an empty box stays empty.
+                If Not PaymentScheduleLine7.HasValue Then PaymentScheduleLine7 = Nothing
             End If
             ' These notifications are raised on every checkbox assignment, unlike the value
             ' setter's, which fire only on a reported change.
