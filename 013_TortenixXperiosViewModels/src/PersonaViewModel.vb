@@ -479,7 +479,7 @@ Public Class PersonaViewModel
             Dim vm As LKPersonaViewModel = Nothing
             If LKPersonaViewModelCollection IsNot Nothing Then
                 vm = LKPersonaViewModelCollection.VMLK.Where(Function(x) x.ID = Me.Persona).FirstOrDefault
-                Dim Model = vm.LKPersonaModel
+                Dim Model = vm?.LKPersonaModel
                 LKPersonaViewModelCollection.VMLK.Remove(vm)
                 If LKPersonaViewModelCollection.VMFilteredLK.Count = 0 Then
                     Await LKPersonaViewModelCollection.SetCurrentLKViewModelAsync(Nothing)
