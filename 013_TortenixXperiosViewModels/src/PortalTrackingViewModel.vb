@@ -644,7 +644,8 @@ Public Class PortalTrackingViewModel
             If Not value Then
                 SchoolbleID = CType(Nothing, Nullable(Of Guid))
             Else
-                SchoolbleID = CType(Nothing, Nullable(Of Guid))
+                ' Ticking keeps the stored link; only an empty box stays empty.
+                If Not Me.SchoolbleID.HasValue Then SchoolbleID = CType(Nothing, Nullable(Of Guid))
             End If
             RaisePropertyChanged("SchoolbleID_IsChecked")
             RaisePropertyChanged("SchoolbleID_Visible")
