@@ -273,7 +273,7 @@ Public Class ProcessHireActivityViewModel
       Dim AcademicYearTermViewModels_Previous As IEnumerator(Of LKAcademicYearTermViewModel) = Nothing
 
       ' do we have any term of the next academic year that started after the end of the current hire - if so default to that year
-      If AcademicYearTermViewModels IsNot Nothing AndAlso Me.HireViewModel.EndDate Is Nothing AndAlso
+      If AcademicYearTermViewModels IsNot Nothing AndAlso Me.HireViewModel.EndDate IsNot Nothing AndAlso
          AcademicYearTermViewModels.Where(Function(x) x.IsNextAcademicYear AndAlso x.FromDate > Me.HireViewModel.EndDate).Any Then
 
         ' get the terms or the next academic year
