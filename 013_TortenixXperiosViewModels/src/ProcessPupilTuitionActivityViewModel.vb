@@ -180,7 +180,7 @@ Public Class ProcessPupilTuitionActivityViewModel
             Dim TuitionApplicantModel As New Models.LKDiaryModel() With {.Phone2Name = "TuitionApplicant ", .Phone2N = DiaryViewModel.TuitionApplicantViewModel.TuitionApplicant, .Notes = VisitorLabel, .NotesSource = Models.Sql.NotesSourceEnum.TuitionSchedule}
             _DiaryModels.Add(TuitionApplicantModel)
             DiaryViewModel.SetTimeWithinSession(BudgetedCalcsIncluded:=False)
-            Await Me.TuitionApplicantViewModel.SetAPIsDiaryTimeAsync(Me.API.DiaryAPI)
+            Await DiaryViewModel.TuitionApplicantViewModel.SetAPIsDiaryTimeAsync(Me.API.DiaryAPI)
         Next
         ' The final save runs after every diary in the collection has been processed.
         Return Await Me.TuitionApplicantViewModel.SaveContextAsync()
