@@ -345,7 +345,7 @@ Partial Public Class ProspectusItemViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return False
 
-            Return Me.TeacherID_TeacherLK?.QualifiedTeacher
+            Return If(Me.TeacherID_TeacherLK?.QualifiedTeacher, False)
         End Get
     End Property
     Public ReadOnly Property TeacherID_QualifiedTeacher_Label As String
@@ -646,7 +646,7 @@ Partial Public Class ProspectusItemViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return False
 
-            Return Me.TeacherID_TeacherLK?.VisionModerator
+            Return If(Me.TeacherID_TeacherLK?.VisionModerator, False)
         End Get
     End Property
     Public ReadOnly Property TeacherID_VisionModerator_Label As String
@@ -680,7 +680,7 @@ Partial Public Class ProspectusItemViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return False
 
-            Return Me.TeacherID_TeacherLK?.VisionAdministrator
+            Return If(Me.TeacherID_TeacherLK?.VisionAdministrator, False)
         End Get
     End Property
     Public ReadOnly Property TeacherID_VisionAdministrator_Label As String
