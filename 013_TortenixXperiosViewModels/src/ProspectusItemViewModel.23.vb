@@ -552,9 +552,9 @@ Partial Public Class ProspectusItemViewModel
 	End Property
 
 	''' <summary>
-	''' Setting the title writes it to the lookup model and the primary-language entry, then
-	''' replaces DescriptionDetail with generated text. For example, "Piano" gives "A selection of
-	''' Piano Lessons", and any typed detail is overwritten.
+	''' Setting the title writes it to the lookup model and, when present, the primary-language
+	''' entry, then replaces DescriptionDetail with generated text. For example, "Piano" gives
+	''' "A selection of Piano Lessons", and any typed detail is overwritten.
 	''' </summary>
 	Public Property Title As String
 		Get
@@ -562,8 +562,8 @@ Partial Public Class ProspectusItemViewModel
 		End Get
 		Set(value As String)
 			Me.LKProspectusItemViewModel.LKProspectusItemModel.Title = value
-			' This expects an entry for the configured language in the language collection.
-			PrimaryProspectusItemLanguageViewModel.Title = value
+			' The primary-language entry is updated only when one exists for the configured language.
+			If PrimaryProspectusItemLanguageViewModel IsNot Nothing Then PrimaryProspectusItemLanguageViewModel.Title = value
 			DescriptionDetail = "A selection of " & Title & " Lessons"
 			RaisePropertyChanged("Title")
 		End Set
@@ -577,7 +577,7 @@ Partial Public Class ProspectusItemViewModel
 
 	''' <summary>
 	''' The getter tolerates a missing primary-language entry and returns Nothing. The setter writes
-	''' to both the lookup model and that entry.
+	''' to the lookup model and, when present, to that entry.
 	''' </summary>
 	Public Property DescriptionDetail As String
 		Get
@@ -585,7 +585,7 @@ Partial Public Class ProspectusItemViewModel
 		End Get
 		Set(value As String)
 			Me.LKProspectusItemViewModel.LKProspectusItemModel.DescriptionDetail = value
-			PrimaryProspectusItemLanguageViewModel.DescriptionDetail = value
+			If PrimaryProspectusItemLanguageViewModel IsNot Nothing Then PrimaryProspectusItemLanguageViewModel.DescriptionDetail = value
 			RaisePropertyChanged("DescriptionDetail")
 		End Set
 	End Property
