@@ -414,7 +414,7 @@ Partial Public Class ProspectusItemViewModel
                 If ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Tuition Then
                     Return XperiosLanguage.GetLanguageString("DurationIncrement", "Duration Increment")
                 End If
-                Return XperiosLanguage.GetLanguageString("MinimumFrequencyUnit_ToolTip", "Minimum number of Frequency Units to Request")
+                Return XperiosLanguage.GetLanguageString("MaximumFrequencyUnit_ToolTip", "Maximum number of Frequency Units to Request")
 
             Case Else
                 Return MyBase.UserDefinedToolTip(PropertyName)
