@@ -1091,7 +1091,7 @@ Partial Public Class ProspectusItemViewModel
                 ' under the Simple-mode zero check.
                 Return 1
             Else
-                Return Activity_ActivityLK?.TeacherActivityCategory
+                Return If(Activity_ActivityLK?.TeacherActivityCategory, 0)
             End If
         End Get
     End Property
