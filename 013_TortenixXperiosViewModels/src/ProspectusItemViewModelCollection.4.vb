@@ -43,9 +43,12 @@ Partial Public Class ProspectusItemViewModelCollection
         Next
 
         ' Now perform inserts/updates
-        Dim lstInsertUpdate As List(Of ProspectusItemModel) = Me.VmList.Where(Function(x) x.ItemModel.WasAddedOrModified AndAlso (ObjectStateAction = ObjectStateActionEnum.AddModifyDelete OrElse ObjectStateAction = ObjectStateActionEnum.AddModify)).Select(Function(y) y.ItemModel).ToList
+        ' Deleted items go to the server with the inserts and updates; the proxy sends their
+        ' Deleted state, so the server removes them.
+        Dim lstInsertUpdate As List(Of ProspectusItemModel) = Me.VmList.Where(Function(x) x.ItemModel.WasAddedOrModified AndAlso (ObjectStateAction = ObjectStateActionEnum.AddModifyDelete OrElse ObjectStateAction = ObjectStateActionEnum.AddModify) _
+                                                                                  OrElse x.ItemModel.IsDeleted AndAlso (ObjectStateAction = ObjectStateActionEnum.AddModifyDelete OrElse ObjectStateAction = ObjectStateActionEnum.Delete)).Select(Function(y) y.ItemModel).ToList
         ' The lookup refresh, sync, delete, after-update and progress steps all sit inside
-        ' this branch. They run only when at least one item is to be inserted or updated.
+        ' this branch. They run only when at least one item is to be inserted, updated or deleted.
         If lstInsertUpdate.Count > 0 Then
             RetVal = Await proxy.UpdateProspectusItemModelListAsync(lstInsertUpdate)
             If Not RetVal.Success Then
