@@ -167,15 +167,23 @@ Partial Public Class ProspectusItemViewModelCollection
                 End If
                 Me.RaisePropertyChanged("AvailableVATCodeLK")
                 Me.RaisePropertyChanged("VATCode_DisplayName")
+                If Not (activityLookupContext.Success AndAlso activityRateLookupContext.Success AndAlso
+                        languageLookupContext.Success AndAlso tortenixFormLookupContext.Success AndAlso
+                        prospectusLookupContext.Success AndAlso resourceGroupLookupContext.Success AndAlso
+                        serviceTypeLookupContext.Success AndAlso subjectLookupContext.Success AndAlso
+                        teacherLookupContext.Success AndAlso vATCodeLookupContext.Success) Then
+                    Return False
+                End If
 
             End If
-            ' This is set even when the lists were skipped or a fetch failed, so later calls do
-            ' nothing. A failed list stays empty until LookupsLoaded is reset.
+            ' This is set when the lists were skipped or every fetch succeeded, so later calls do
+            ' nothing. A failed fetch returns False above and leaves it unset, so the next call
+            ' fetches again.
             Me.LookupsLoaded = True
         End If
 
-        ' The result is True on every path, including failed fetches, so callers cannot use it to
-        ' detect a failed load.
+        ' A failed fetch returned False above, so True here means every list loaded or none was
+        ' needed.
         Return True
     End Function
 
