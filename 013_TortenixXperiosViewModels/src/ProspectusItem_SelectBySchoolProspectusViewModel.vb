@@ -256,7 +256,8 @@ Public Class ProspectusItem_SelectBySchoolProspectusViewModel : Inherits ListIte
                 Current = Nothing
                 ActivityRate1 = Current
             Else
-                Current = Nothing
+                ' Ticking keeps the chosen rate; only an empty box stays empty.
+                If Not Current.HasValue Then Current = Nothing
                 ActivityRate1 = Current
             End If
             RaisePropertyChanged("ActivityRate1_IsChecked")
