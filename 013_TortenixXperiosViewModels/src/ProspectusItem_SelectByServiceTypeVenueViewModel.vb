@@ -159,6 +159,7 @@ Public Class ProspectusItem_SelectByServiceTypeVenueViewModel
 
                     If ChangePropertyValue(ItemModel.ActivityDsc, value, "ActivityDsc") = True Then
                         RaisePropertyChanged("ActivityDsc")
+                        RaisePropertyChanged("ActivityDsc_Visible")
                     End If
                     ItemModel.MarkAsModified()
                     If Attached = True Then
@@ -1751,6 +1752,7 @@ Public Class ProspectusItem_SelectByServiceTypeVenueViewModel
 
                     If ChangePropertyValue(ItemModel.Title, value, "Title") = True Then
                         RaisePropertyChanged("Title")
+                        RaisePropertyChanged("Title_Visible")
                     End If
                     ItemModel.MarkAsModified()
                     If Attached = True Then
