@@ -82,9 +82,11 @@ Public Class ProspectusWB
 
         If VT.Success = False Then
             ErrorAction.Invoke(1, XperiosLanguage.GetLanguageString("ValidationFailedVenue_Label", "Validation failed on Venue Lookup") & " " & VT.ErrorContext.Message)
+            Return False
 
         ElseIf VT.ModelList.Count = 0 Then
             ErrorAction.Invoke(0, XperiosLanguage.GetLanguageString("RecordNotFoundVenue_Label", "Record Not found for Venue") & " " & Me.VenueName)
+            Return False
 
         Else
             ' Venue must exist and be either a school or a centre; then set the vartiables we use for building crossref ef 'find' statements and queries
@@ -106,6 +108,7 @@ Public Class ProspectusWB
 
             Else
                 ErrorAction.Invoke(0, XperiosLanguage.GetLanguageString("ValidationFailed_Label", "Validation Failed") & "- " & Me.VenueName & " " & XperiosLanguage.GetLanguageString("NotRegisteredCentreSchool_Label", "is not registered as a School or Centre"))
+                Return False
             End If
 
         End If
