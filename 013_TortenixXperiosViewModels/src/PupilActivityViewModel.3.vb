@@ -116,7 +116,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
     Public ReadOnly Property FullPaymentTitle As String
         Get
-            Return InstallmentPlanModel?.FullPaymentDetail
+            Return InstallmentPlanModel?.FullPaymentTitle
         End Get
     End Property
 
