@@ -137,13 +137,10 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public Overridable ReadOnly Property PupilCurrentSchool As Guid?
         Get
             If PupilViewModel IsNot Nothing AndAlso PupilViewModel.PupilSchoolViewModelCollection IsNot Nothing Then
-                ' Sorting by the Boolean test puts schools that start after StartDate first and
-                ' those starting on or before it last. OrderBy keeps list order among equal keys,
-                ' so LastOrDefault takes the last matching school in list order, not the latest by
-                ' date. If no school started by StartDate, every key is False and the last school
-                ' in the list is still returned. Example: schools A, B, C with keys True, True,
-                ' False sort to C, A, B and give B.
-                Dim _PupilSchoolViewModel = PupilViewModel.PupilSchoolViewModelCollection.VmList.OrderBy(Function(x) x.StartDate <= StartDate).LastOrDefault
+                ' Only schools starting on or before StartDate are considered (every school while
+                ' StartDate is not set), and the one with the latest start date is taken. If no
+                ' school started by StartDate, Nothing is returned.
+                Dim _PupilSchoolViewModel = PupilViewModel.PupilSchoolViewModelCollection.VmList.Where(Function(x) Not StartDate.HasValue OrElse x.StartDate <= StartDate.Value).OrderBy(Function(x) x.StartDate).LastOrDefault
                 If _PupilSchoolViewModel IsNot Nothing Then
                     Return _PupilSchoolViewModel.SchoolID
                 End If
