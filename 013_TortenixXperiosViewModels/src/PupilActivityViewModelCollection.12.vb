@@ -160,7 +160,7 @@ Partial Public Class PupilActivityViewModelCollection
                     ' Each tuition applicant in this list that points at the cancelled hire
                     ' has its HireID and HireRequired cleared, so it no longer references the
                     ' hire.
-                    For Each paTeacherViewModel In VmList.Where(Function(d) DirectCast(d, TuitionApplicantViewModel).HireID = paViewModel.ActivityID)
+                    For Each paTeacherViewModel In VmList.OfType(Of TuitionApplicantViewModel)().Where(Function(d) d.HireID.HasValue AndAlso d.HireID.Value = paViewModel.ActivityID)
                         Dim svResponse As ServerReplyContext = Await DirectCast(paTeacherViewModel, TuitionApplicantViewModel).EnsureItemLoadedAsync()
                         DirectCast(paTeacherViewModel, TuitionApplicantViewModel).HireID = Nothing
                         DirectCast(paTeacherViewModel, TuitionApplicantViewModel).HireRequired = Nothing
