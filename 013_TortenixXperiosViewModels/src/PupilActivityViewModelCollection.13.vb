@@ -162,17 +162,16 @@ Partial Public Class PupilActivityViewModelCollection
         Dim PupilActivityModel = DirectCast(ServerReplyContext.WebResult, PupilActivityModel)
         Me.RootViewModel.AddToMessagePanel(ActivityDsc & " has been withdrawn.", If(Me.ParentViewModel Is Nothing, Nothing, Me.ParentViewModel), System.Drawing.Color.Blue)
 
-        ' Started without Await, so the transaction save below can begin before this reload
-        ' finishes.
-        Call Me.SaveAndReloadContactActivityViewModelCollectionsAsync(
+        ' Awaited, so the transaction save below begins only once this reload has finished.
+        Await Me.SaveAndReloadContactActivityViewModelCollectionsAsync(
             ServerReplyContext,
             TuitionProspectusItemID,
             ContactActivityTypeEnum.Withdraw)
 
         If Not PostTransactionViewModel Is Nothing Then
 
-            ' Also not awaited. It runs only after the server withdrawal has returned.
-            Call PostTransactionViewModel.SaveItemAsync()
+            ' Also awaited. It runs only after the server withdrawal has returned.
+            Await PostTransactionViewModel.SaveItemAsync()
 
         End If
 
