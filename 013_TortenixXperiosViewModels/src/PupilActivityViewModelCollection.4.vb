@@ -148,9 +148,8 @@ Partial Public Class PupilActivityViewModelCollection
         If Not ServerReply.Success Then Return ServerReply
 
         If ResourceAssignmentViewModelCollection IsNot Nothing Then
-            ' No ObjectStateAction is passed here, so this call uses the collection's default
-            ' action.
-            ServerReply = Await ResourceAssignmentViewModelCollection.UpdateListAsync()
+            ' The same ObjectStateAction is passed here as for every other category.
+            ServerReply = Await ResourceAssignmentViewModelCollection.UpdateListAsync(ObjectStateAction)
             If Not ServerReply.Success Then Return ServerReply
         End If
 
