@@ -154,9 +154,10 @@ Partial Public Class PupilActivityViewModelCollection
         ComsVM = New CommunicationsViewModel(Me.RootViewModel, Me, CommunicationMode)
         ' The standard list is defined before any recipient is added. With more than one
         ' selected activity the message goes as a group SMS. Each activity adds one recipient
-        ' from its debtor, loaded one at a time, and a recipient with no email starts
-        ' deselected. Progress advances by one per activity, so three selected activities give
-        ' three steps. The message is shown only after the progress scope closes.
+        ' from its debtor, loaded one at a time, and a recipient with no mobile (SMS) or no
+        ' email (other modes) starts deselected. Progress advances by one per activity, so
+        ' three selected activities give three steps. The message is shown only after the
+        ' progress scope closes.
         ComsVM.DefineStandardContactList()
         'Show progress
         Using Update As New UnitOfScreenUpdate(Me, "Prepare Message", Me.PupilActivityViewModelCollection.SelectedList.Count, 100)
@@ -182,8 +183,8 @@ Partial Public Class PupilActivityViewModelCollection
                     .Mobile = VM.DebtorViewModel.LKDebtorViewModel.Mobile1,
                     .IsSelected = True
                 }
-                'Do we have an email address for all contacts
-                If CommsInfo.Email = "" Then CommsInfo.IsSelected = False
+                'Do we have the address this mode needs for all contacts
+                If If(CommunicationMode = CommunicationsViewModel.CommunicationModeEnum.SMS, CommsInfo.Mobile, CommsInfo.Email) = "" Then CommsInfo.IsSelected = False
                 'add pupil contact to comms
                 ComsVM.Recipients.Add(CommsInfo)
                 'Increment 
