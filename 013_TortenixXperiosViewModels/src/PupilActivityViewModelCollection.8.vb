@@ -158,7 +158,7 @@ Partial Public Class PupilActivityViewModelCollection
         Me.ShowActivityGrid = True
 
 
-        Return New ServerReplyContext()
+        Return lkList
 
     End Function
 
