@@ -55,7 +55,7 @@ Partial Public Class PupilActivityWB
                 ' extra minus one. For example, with DayNo 2 and a first session on a Wednesday
                 ' (3), 2 - 3 is negative, so the date moves 2 - 3 + 7 - 1 = 5 days to the
                 ' following Monday.
-                If DayNo - DiaryDate.DayOfWeek < 0 Then
+                If DayNo - DiaryDate.DayOfWeek <= 0 Then
                     DiaryDate = DiaryDate.AddDays(DayNo - DiaryDate.DayOfWeek + 7 - 1)
                 Else
                     DiaryDate = DiaryDate.AddDays(DayNo - DiaryDate.DayOfWeek - 1)
@@ -171,6 +171,7 @@ Partial Public Class PupilActivityWB
 
                 ssCounter += 1
                 SessionNo += 1
+                DiaryDate = GetNextDateTime(DiaryDate, ActivityPlanYearViewModel.Frequency)
             End While
 
         Next
@@ -184,17 +185,17 @@ Partial Public Class PupilActivityWB
 
         Select Case Frequency
             Case "D"
-                xDate.AddDays(1)
+                xDate = xDate.AddDays(1)
             Case "W"
-                xDate.AddDays(7)
+                xDate = xDate.AddDays(7)
             Case "B"
-                xDate.AddDays(7)
+                xDate = xDate.AddDays(7)
             Case "M"
-                xDate.AddMonths(1)
+                xDate = xDate.AddMonths(1)
             Case "T"
-                xDate.AddDays(1)
+                xDate = xDate.AddDays(1)
             Case Else
-                xDate.AddDays(7)
+                xDate = xDate.AddDays(7)
         End Select
 
         Return xDate
