@@ -151,6 +151,7 @@ Partial Public Class PupilActivityWB
                             Dim DContact As ServerModelReplyContext(Of ContactModel) = Await ContactProxy.GetContactModelAsync(D.Debtor)
                             If Not DContact.Success Then
                                 ErrorAction.Invoke($"{XperiosLanguage.GetLanguageString("CommitFailedDebtor_Label", "Commit failed at debtor")} {DContact.ErrorContext.Message}")
+                                Return False
                             End If
                             Dim NewDebtor As New DebtorModel() With {.Debtor = D.Debtor, .AccountNo = D.AccountNo, .ContactModel = DContact.Model}
                             ' The fetched contact is marked Unmodified so saving the debtor
