@@ -82,6 +82,10 @@ Public Partial Class PupilActivityWB
             End If
 
             Dim actPlanYear = actPlan.ActivityPlanYearViewModelCollection.VmList.Where(Function(x) x.AcademicYear = Parent.AcademicYearViewModel.AcademicYear).FirstOrDefault
+            If actPlanYear Is Nothing Then
+                ErrorAction(XperiosLanguage.GetLanguageString("CommitFailedActivityPlanYear_Label", "Commit failed reading activity plan year"))
+                Return False
+            End If
             Dim diaryMods As New List(Of DiaryModel)
 
             Using diaryProxy As New DiaryProxy
