@@ -62,7 +62,7 @@ Partial Public Class PupilActivityWB
         Set(value As Date?)
             m_DOB = value
             If value < "01-Jan-1900" Then
-                Stop
+                If Debugger.IsAttached Then Stop
             End If
         End Set
         Get
