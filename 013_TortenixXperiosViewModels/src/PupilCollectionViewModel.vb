@@ -75,6 +75,7 @@ Partial Public Class PupilActivityViewModelCollection
                                                          StartDateOptionEnum.DaySelect))
             End If
         End If
+        Return ReplyContext
     End Function
 
     Private Async Function TransferDragActionAsync(
@@ -189,7 +190,10 @@ Partial Public Class PupilActivityViewModelCollection
         Await HireViewModel.LoadAssignmentsAsync
         ' A hire with no assignments has nothing to provide, so nothing changes.
         If HireViewModel.ResourceAssignments.Count > 0 Then
-            Await HireViewModel.EnsureItemLoadedAsync 'Else New Hire item has no assignments
+            Dim LoadReplyContext = Await HireViewModel.EnsureItemLoadedAsync 'Else New Hire item has no assignments
+            If Not LoadReplyContext.Success Then
+                Return LoadReplyContext
+            End If
 
             Dim ResourceAssignmentViewModel As ResourceAssignmentViewModel = ResourceAssignmentViewModelCollection.CurrentListViewModel
 
