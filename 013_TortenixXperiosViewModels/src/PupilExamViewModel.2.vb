@@ -496,7 +496,7 @@ Partial Public Class PupilExamViewModel
          ' other edit.
          TeacherID = CType(Nothing, Guid?)
       Else
-        If Me.AvailableTeacherLK.Count = 0 Then
+        If Me.AvailableTeacherLK Is Nothing OrElse Me.AvailableTeacherLK.Count = 0 Then
           DisplayMessage("Select " & TeacherID_Label, "No 'Teachers' found. Please close this form and define at least one 'Teacher' in order to select this option")
         Else
           ' Ticking the box selects the first entry of AvailableTeacherLK, which is the filtered
