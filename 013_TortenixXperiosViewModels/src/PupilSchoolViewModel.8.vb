@@ -22,7 +22,7 @@ Partial Public Class PupilSchoolViewModel
             Throw New Exception("Pupil not found")
         End If
 
-        Item.Pupil.Value = rply.Item
+        Item.Pupil = rply.Item
 
     End Function
 
