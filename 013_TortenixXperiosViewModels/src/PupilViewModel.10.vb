@@ -89,7 +89,7 @@ Partial Public Class PupilViewModel
             ' view form treats as empty.
             Return If(Bootstrapper.IsDesignMode,
             0,
-            Contact2ID_ContactLK?.ContactCategory)
+            If(Contact2ID_ContactLK?.ContactCategory, 0))
         End Get
     End Property
     Public ReadOnly Property Contact2ID_ContactCategory_Formatted() As String
@@ -424,7 +424,7 @@ Partial Public Class PupilViewModel
             ' it as empty.
             Return If(Bootstrapper.IsDesignMode,
             CSng(1.0),
-            Contact2ID_ContactLK?.Longitude)
+            If(Contact2ID_ContactLK?.Longitude, 0.0F))
         End Get
     End Property
     Public ReadOnly Property Contact2ID_Longitude_Formatted() As String
@@ -472,7 +472,7 @@ Partial Public Class PupilViewModel
         Get
             Return If(Bootstrapper.IsDesignMode,
             CSng(1.0),
-            Contact2ID_ContactLK?.Latitude)
+            If(Contact2ID_ContactLK?.Latitude, 0.0F))
         End Get
     End Property
     Public ReadOnly Property Contact2ID_Latitude_Formatted() As String
@@ -518,7 +518,7 @@ Partial Public Class PupilViewModel
         Get
             Return If(Bootstrapper.IsDesignMode,
             False,
-            Contact2ID_ContactLK?.BlockAllCommunication)
+            If(Contact2ID_ContactLK?.BlockAllCommunication, False))
         End Get
     End Property
     Public ReadOnly Property Contact2ID_BlockAllCommunication_Label() As String
