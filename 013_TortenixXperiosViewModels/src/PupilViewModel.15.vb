@@ -59,6 +59,9 @@ Partial Public Class PupilViewModel
         RefreshToolbar()
         ' Schools are loaded before the base step runs.
         rc = Await Me.LoadPupilSchoolsAsync
+        If rc.Success = False Then
+            Return rc
+        End If
 
         rc = Await MyBase.AfterGetItemAsync()
 

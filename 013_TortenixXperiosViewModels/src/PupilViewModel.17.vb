@@ -31,10 +31,11 @@ Partial Public Class PupilViewModel
 
 
         Await Me.LoadLinkedTablesAsync()
-        Await Me.AfterGetItemAsync()
+        Dim AfterReply = Await Me.AfterGetItemAsync()
 
         ' This is cleared last, so the freshly loaded record starts unmodified.
         Me.Modified = False
+        If Not AfterReply.Success Then Return AfterReply
         Return ThisReply.ToServerReplyContext()
     End Function
 #End Region
