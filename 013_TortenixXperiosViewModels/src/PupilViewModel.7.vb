@@ -520,7 +520,7 @@ Partial Public Class PupilViewModel
                     Case ContactCategoryEnum.Teacher
                         lxValue = "Teacher"
                     Case ContactCategoryEnum.XperiosCustomer
-                        lxValue = "XperiosTeacher"
+                        lxValue = "XperiosCustomer"
                     Case ContactCategoryEnum.Crediror
                         lxValue = "Crediror"
                     Case ContactCategoryEnum.Pupil
