@@ -98,7 +98,8 @@ Public Class Pupil_SplitIntoDebtorViewModel
       Else 'Value now True
         Dim CurrentValue As Guid?
         CurrentValue = Nothing
-        Debtor = CurrentValue
+        ' Ticking keeps the stored debtor; only an empty box stays empty.
+        If Not Debtor.HasValue Then Debtor = CurrentValue
       End If
       RaisePropertyChanged("Debtor_IsChecked")
       RaisePropertyChanged("Debtor_Visible")
@@ -318,7 +319,7 @@ Public Class Pupil_SplitIntoDebtorViewModel
           Return True
         Case CheckVisibilityEnum.Hide_if_Zero_or_Null 'if ViewMode.UI_Add then always return True
           If Me.ViewMode = ViewModeEnum.UI_Edit Then
-            If ErrorNumber = 0 Then
+            If ErrorNumber Is Nothing OrElse ErrorNumber = 0 Then
               Return False
             Else
               Return True
