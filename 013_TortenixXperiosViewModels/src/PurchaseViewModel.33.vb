@@ -12,17 +12,20 @@ Imports Tortenix.Xperios.ViewModels.Inorm.Common
 Partial Public Class PurchaseViewModel
     Inherits ListModifyItemBaseViewModel
 
+    Private _DLInvoiceLineLKTerm As Integer
+
     ''' <summary>
-    ''' Loads the invoice lines grouped for term 1 at most once and preselects the first entry.
+    ''' Loads the invoice lines grouped for term 1 unless already loaded for term 1, and preselects the first entry.
     ''' </summary>
     Private Async Function EnsureTerm1InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
 
-        ' All six term loaders test and fill this one list, so a call that finds it non-empty
-        ' keeps it, whichever term filled it.
-        If _DLInvoiceLineLK.Count = 0 Then
+        ' All six term loaders fill this one list, so a call keeps it only when it is non-empty
+        ' and was filled for the same term.
+        If _DLInvoiceLineLK.Count = 0 OrElse _DLInvoiceLineLKTerm <> 1 Then
 
             ' The second argument is the term number: 1 here, 1 to 6 across these loaders.
             _DLInvoiceLineLK = Await _BLDLInvoiceLineLK.ListInvoiceLinesGroupByTerm(_ID, 1)
+            _DLInvoiceLineLKTerm = 1
 
             ' On an empty result nothing is selected and Count stays 0, so the next call
             ' fetches again.
@@ -35,9 +38,10 @@ Partial Public Class PurchaseViewModel
 
     Private Async Function EnsureTerm2InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
 
-        If _DLInvoiceLineLK.Count = 0 Then
+        If _DLInvoiceLineLK.Count = 0 OrElse _DLInvoiceLineLKTerm <> 2 Then
 
             _DLInvoiceLineLK = Await _BLDLInvoiceLineLK.ListInvoiceLinesGroupByTerm(_ID, 2)
+            _DLInvoiceLineLKTerm = 2
 
             _DLInvoiceLineLK.FirstOrDefault()?.SetSelected()
 
@@ -48,9 +52,10 @@ Partial Public Class PurchaseViewModel
 
     Private Async Function EnsureTerm3InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
 
-        If _DLInvoiceLineLK.Count = 0 Then
+        If _DLInvoiceLineLK.Count = 0 OrElse _DLInvoiceLineLKTerm <> 3 Then
 
             _DLInvoiceLineLK = Await _BLDLInvoiceLineLK.ListInvoiceLinesGroupByTerm(_ID, 3)
+            _DLInvoiceLineLKTerm = 3
 
             _DLInvoiceLineLK.FirstOrDefault()?.SetSelected()
 
@@ -61,9 +66,10 @@ Partial Public Class PurchaseViewModel
 
     Private Async Function EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
 
-        If _DLInvoiceLineLK.Count = 0 Then
+        If _DLInvoiceLineLK.Count = 0 OrElse _DLInvoiceLineLKTerm <> 4 Then
 
             _DLInvoiceLineLK = Await _BLDLInvoiceLineLK.ListInvoiceLinesGroupByTerm(_ID, 4)
+            _DLInvoiceLineLKTerm = 4
 
             _DLInvoiceLineLK.FirstOrDefault()?.SetSelected()
 
@@ -74,9 +80,10 @@ Partial Public Class PurchaseViewModel
 
     Private Async Function EnsureTerm5InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
 
-        If _DLInvoiceLineLK.Count = 0 Then
+        If _DLInvoiceLineLK.Count = 0 OrElse _DLInvoiceLineLKTerm <> 5 Then
 
             _DLInvoiceLineLK = Await _BLDLInvoiceLineLK.ListInvoiceLinesGroupByTerm(_ID, 5)
+            _DLInvoiceLineLKTerm = 5
 
             _DLInvoiceLineLK.FirstOrDefault()?.SetSelected()
 
@@ -87,9 +94,10 @@ Partial Public Class PurchaseViewModel
 
     Private Async Function EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
 
-        If _DLInvoiceLineLK.Count = 0 Then
+        If _DLInvoiceLineLK.Count = 0 OrElse _DLInvoiceLineLKTerm <> 6 Then
 
             _DLInvoiceLineLK = Await _BLDLInvoiceLineLK.ListInvoiceLinesGroupByTerm(_ID, 6)
+            _DLInvoiceLineLKTerm = 6
 
             _DLInvoiceLineLK.FirstOrDefault()?.SetSelected()
 
@@ -101,7 +109,7 @@ Partial Public Class PurchaseViewModel
 
     Private Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
 
-        ' This follows the same load-once rule: a non-empty list is never fetched again.
+        ' This list loads once: when non-empty, it is never fetched again.
         If _PupilLK.Count = 0 Then
 
             _PupilLK = Await _BLPupilLK.ListPupils
