@@ -223,7 +223,7 @@ Partial Public Class PurchaseViewModel
             If ChangePropertyValue(ItemModel.AdditionalInformationForm, value, "AdditionalInformationForm") = True Then
                 RaisePropertyChanged("AdditionalInformationForm")
                 RaisePropertyChanged("AdditionalInformationForm_Visible")
-                RaisePropertyChanged("AdditionalInformationForm_AdditionalInformationFormLK")
+                RaisePropertyChanged("AdditionalInformationForm_TortenixFormLK")
             End If
             ItemModel.MarkAsModified()
             If Attached = True Then ParentCollection.Modified = True
