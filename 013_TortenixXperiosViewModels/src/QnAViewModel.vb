@@ -157,8 +157,9 @@ Public Class QnAViewModel
 
     Public Property SelectedQuestion As String
         Get
-            ' -1 means no selection. Any other value indexes ItemModel.Questions directly.
-            If SelectedIndex = -1 Then Return Nothing
+            ' -1, or an index past the end of ItemModel.Questions, means no selection. Any other
+            ' value indexes ItemModel.Questions directly.
+            If SelectedIndex = -1 OrElse SelectedIndex >= ItemModel.Questions.Count Then Return Nothing
             Return ItemModel.Questions(SelectedIndex)
         End Get
         Set(value As String)
