@@ -96,6 +96,8 @@ Public Class QueryInsightViewModel
         Select Case Token.ToString
           Case "TOKEN_DECLARE"
             CurrentVariable = New SQLVariable
+            SQLVariableDefaultActive = False
+            SQLVariableDataTypeActive = False
         End Select
 
         If CurrentVariable IsNot Nothing Then
@@ -122,6 +124,10 @@ Public Class QueryInsightViewModel
               SQLVariableDefaultActive = False
               If CT.Sql.StartsWith("/*") Then
                 CurrentVariable.Comment = CT.Sql.Substring(2)
+                If CurrentVariable.Comment.EndsWith("*/") Then
+                  CurrentVariable.Comment = CurrentVariable.Comment.Substring(0, CurrentVariable.Comment.Length - 2)
+                  SQLVariableCommentActive = True
+                End If
               ElseIf CT.Sql.EndsWith("*/") Then
                 CurrentVariable.Comment &= CT.Sql.Substring(0, CT.Sql.Length - 2)
                 SQLVariableCommentActive = True
