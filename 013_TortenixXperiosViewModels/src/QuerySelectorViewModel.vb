@@ -304,6 +304,9 @@ Public Class QuerySelectorViewModel
         ' rather than showing the previous results.
         SectionList = New List(Of QuerySectionViewModel)
         LKQueryViewModelList = New List(Of LKQueryViewModel)
+        Dim LookupFilter = Filter
+        Dim NewSectionList As New List(Of QuerySectionViewModel)
+        Dim NewLKQueryViewModelList As New List(Of LKQueryViewModel)
 
         Using qp As New QueryProxy(True, False)
 
@@ -311,12 +314,12 @@ Public Class QuerySelectorViewModel
             Dim WhereClause = ""
             ' A filter of Nothing also compares equal to "" in Visual Basic, so both load
             ' every query.
-            If Filter <> "" Then
+            If LookupFilter <> "" Then
                 ' Quotes are doubled so the filter stays inside one SQL string literal:
                 ' O'Brien becomes O''Brien. The % and _ characters still act as LIKE
                 ' wildcards. The description can match anywhere, but tags must start with the
                 ' filter.
-                Dim SafeFilter = Filter.Replace("'", "''")
+                Dim SafeFilter = LookupFilter.Replace("'", "''")
                 WhereClause = $"QueryDsc like '%{SafeFilter}%' or Tags like '{SafeFilter}%'"
             End If
 
@@ -325,12 +328,15 @@ Public Class QuerySelectorViewModel
             If Reply.Success = False Then
                 Return Reply.ToServerReplyContext
             End If
+            If LookupFilter <> Filter Then
+                Return New ServerReplyContext
+            End If
             For Each QueryModel In Reply.ModelList
 
                 ' The same instance is added to the flat list used for Guid selection and to
                 ' its subsection's list.
                 Dim LKQueryViewModel As New LKQueryViewModel With {.LKQueryModel = QueryModel}
-                LKQueryViewModelList.Add(LKQueryViewModel)
+                NewLKQueryViewModelList.Add(LKQueryViewModel)
                 ' An empty description is filed under "Miscellaneous". Sections are matched by
                 ' their displayed name, so two enum values with the same description share one
                 ' section.
@@ -338,10 +344,10 @@ Public Class QuerySelectorViewModel
                 If SectionName = "" Then
                     SectionName = "Miscellaneous"
                 End If
-                Dim SectionModel As QuerySectionViewModel = SectionList.Where(Function(x) x.SectionName = SectionName).FirstOrDefault
+                Dim SectionModel As QuerySectionViewModel = NewSectionList.Where(Function(x) x.SectionName = SectionName).FirstOrDefault
                 If SectionModel Is Nothing Then
                     SectionModel = New QuerySectionViewModel With {.SectionName = SectionName, .SubSectionList = New List(Of QuerySubSectionViewModel)}
-                    SectionList.Add(SectionModel)
+                    NewSectionList.Add(SectionModel)
                 End If
 
                 Dim SubSectionName = QueryModel.QuerySubSection
@@ -361,8 +367,10 @@ Public Class QuerySelectorViewModel
             Next
         End Using
 
-        ' The setter above raised its change notice while the new list was still empty.
-        ' Filling the list in place raises nothing, so the view is told again here.
+        ' The filled lists are set only now, and the view is told again here in case the
+        ' setter raised nothing.
+        LKQueryViewModelList = NewLKQueryViewModelList
+        SectionList = NewSectionList
         RaisePropertyChanged("SectionList")
         Return New ServerReplyContext
     End Function
