@@ -310,6 +310,10 @@ Public Class RefundApprovalTaskViewModelCollection
             'to get the payment we want to extend the invoice view model with the payment vms
             'to do this we are reloading the dl invoices
             ClReply = Await ContactLedgerViewModelCollection.GetLookupTransactionsByDebtorAsync(refundTaskID, True)
+            If ClReply.Success = False Then
+                DisplayErrorMessage("ProcessTask", ClReply.ErrorContext, True, Nothing)
+                Exit Function
+            End If
 
             ' If no invoice matches invoiceTransID, vmInvoice is Nothing and the calls that
             ' follow throw. The same happens to vmPayment when the refund is not among the
