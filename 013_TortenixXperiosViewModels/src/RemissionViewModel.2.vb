@@ -35,7 +35,7 @@ Partial Public Class RemissionViewModel
             ' ServiceType stays unset, so the getter still reports False.
             If Not value Then
                 ServiceType = Nothing
-            ElseIf AvailableServiceTypeLK.Count = 0 Then
+            ElseIf AvailableServiceTypeLK Is Nothing OrElse AvailableServiceTypeLK.Count = 0 Then
                 BaseViewModel.DisplayMessage("Select " & ServiceType_Label, "No 'Service Types' found. Please close this form and define at least one 'Service Type' in order to select this option")
             Else
                 ServiceType_ServiceTypeLK = AvailableServiceTypeLK(0)
@@ -806,7 +806,10 @@ Partial Public Class RemissionViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
-            Return ServiceType_ServiceTypeLK?.ServiceTypeCategory
+            If ServiceType_ServiceTypeLK Is Nothing Then
+                Return 0
+            End If
+            Return ServiceType_ServiceTypeLK.ServiceTypeCategory
         End Get
     End Property
 
