@@ -159,7 +159,7 @@ Partial Public Class RemissionViewModel
                    lkVM = LKRemissionViewModelCollection.VMLK.
                               Where(Function(f) f.ID = Remission).
                               FirstOrDefault
-                   Dim lkmodel = lkVM.LKRemissionModel
+                   Dim lkmodel = lkVM?.LKRemissionModel
                    '3. Remove the record
                    LKRemissionViewModelCollection.VMLK.Remove(lkVM)
 
