@@ -79,14 +79,14 @@ Public Class RepairerViewModel
     Public Overrides Function ShowCommunicationTools(ToolBarItemKey As String) As Boolean?
         Select Case ToolBarItemKey
             Case "SendMail"
-                Return ContactViewModel.Email <> ""
+                Return ContactViewModel IsNot Nothing AndAlso ContactViewModel.Email <> ""
             Case "SendSMS"
                 ' Either mobile number is enough to offer SMS.
-                Return ContactViewModel.Mobile1 <> "" Or ContactViewModel.Mobile2 <> ""
+                Return ContactViewModel IsNot Nothing AndAlso (ContactViewModel.Mobile1 <> "" Or ContactViewModel.Mobile2 <> "")
             Case "Messaging"
-                Return ContactViewModel.ZendevioContactID.HasValue AndAlso XperiosViewModel.IsMessagingAvailable
+                Return ContactViewModel IsNot Nothing AndAlso ContactViewModel.ZendevioContactID.HasValue AndAlso XperiosViewModel.IsMessagingAvailable
             Case "SecureMessage"
-                Return ContactViewModel.ZendevioContactID.HasValue
+                Return ContactViewModel IsNot Nothing AndAlso ContactViewModel.ZendevioContactID.HasValue
             Case "AddJournalEntry"
                 Return True
             Case Else
@@ -192,7 +192,7 @@ Public Class RepairerViewModel
             Dim Value = GetDisplayName()
             If Value = "" Then
                 If LKViewModel Is Nothing Then
-                    Value = If(ContactViewModel.ContactName Is Nothing, "", ContactViewModel.ContactName)
+                    Value = If(ContactViewModel?.ContactName Is Nothing, "", ContactViewModel.ContactName)
                     If Value = "" AndAlso ItemModel IsNot Nothing AndAlso ItemModel.IsAdded Then Value = "Adding New Record"
                 Else
                     Value = LKViewModel.DisplayName
@@ -363,7 +363,7 @@ Public Class RepairerViewModel
             Dim VMLK As LKRepairerViewModel = Nothing
             If LKRepairerViewModelCollection IsNot Nothing Then
                 VMLK = LKRepairerViewModelCollection.VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
-                Dim DeletedModel = VMLK.LKRepairerModel
+                Dim DeletedModel = VMLK?.LKRepairerModel
                 LKRepairerViewModelCollection.VMLK.Remove(VMLK)
                 ' After removal the current entry is cleared if the filtered list is empty.
                 ' Otherwise the selection is reset to none.
