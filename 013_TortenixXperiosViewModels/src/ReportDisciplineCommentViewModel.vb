@@ -145,7 +145,7 @@ Partial Public Class ReportDisciplineCommentViewModel
 			Else
 				' With no comments to pick, a message is shown and ReportComment stays empty, so
 				' the box reads back as unchecked.
-				If Me.AvailableReportCommentLK.Count = 0 Then
+				If Me.AvailableReportCommentLK Is Nothing OrElse Me.AvailableReportCommentLK.Count = 0 Then
 					Me.DisplayMessage("Select " & Me.ReportComment_Label, "No 'Report Comments' found. Please close this form and define at least one 'Report Comment' in order to select this option")
 				Else
 					Me.ReportComment_ReportCommentLK = Me.AvailableReportCommentLK(0)
@@ -448,9 +448,9 @@ Partial Public Class ReportDisciplineCommentViewModel
 	Public ReadOnly Property [ReportComment_Position] As Integer
 		Get
 			If Bootstrapper.IsDesignMode Then Return 1
-			' With no entry selected, the Nothing result converts to 0, which DisplayOnly
+			' With no entry selected, 0 is returned, which DisplayOnly
 			' visibility treats as hidden.
-			Return [ReportComment_ReportCommentLK]?.Position
+			Return If([ReportComment_ReportCommentLK]?.Position, 0)
 		End Get
 	End Property
 	Public ReadOnly Property [ReportComment_Position_Label] As String
