@@ -339,7 +339,8 @@ Public Class ReportDisciplineComment_SelectCommentsByReportDisciplineViewModel
             If value = False Then
                 ReportComment = Nothing
             Else
-                ReportComment = Nothing
+                ' Ticking keeps the chosen comment; only an empty box stays empty.
+                If Not ReportComment.HasValue Then ReportComment = Nothing
             End If
             RaisePropertyChanged("ReportComment_IsChecked")
             RaisePropertyChanged("ReportComment_Visible")
