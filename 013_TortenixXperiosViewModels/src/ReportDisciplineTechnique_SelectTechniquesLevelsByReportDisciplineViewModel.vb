@@ -257,8 +257,8 @@ End Property
 
 Public ReadOnly Property LevelPosition_ToolTip As String
 		Get
-			Dim ToolTipText as String = UserDefinedToolTip("Position")
-			If ToolTipText = "" Then ToolTipText = "Enter Position"
+			Dim ToolTipText as String = UserDefinedToolTip("LevelPosition")
+			If ToolTipText = "" Then ToolTipText = "Enter LevelPosition"
 			Return ToolTipText
 		End Get
 End Property
