@@ -804,8 +804,8 @@ Public Class ReportDisciplineViewModel
                 Exit Function
             End If
 
-            If ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.CurrentListViewModel Is Nothing Then
-                ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.VmList.Remove(CType(ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.CurrentListViewModel, ReportDisciplineTechniqueViewModel))
+            If Not ReportDisciplineTechniqueViewModel Is Nothing Then
+                ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.VmList.Remove(ReportDisciplineTechniqueViewModel)
 
             End If
 
