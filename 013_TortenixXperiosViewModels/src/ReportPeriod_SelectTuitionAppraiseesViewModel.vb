@@ -573,9 +573,9 @@ Public Class ReportPeriod_SelectTuitionAppraiseesViewModel
     End Property
     Public ReadOnly Property VenueID_ToolTip() As String
         Get
-            ' The user tooltip is looked up under "ContactID", but the language fallback uses the
+            ' The user tooltip is looked up under "VenueID", and the language fallback uses the
             ' "VenueID_ToolTip" key.
-            Dim UserToolTip As String = UserDefinedToolTip("ContactID")
+            Dim UserToolTip As String = UserDefinedToolTip("VenueID")
             If UserToolTip = "" Then UserToolTip = XperiosLanguage.GetLanguageString("VenueID_ToolTip", "Enter Venue ID")
             Return UserToolTip
         End Get
