@@ -1093,8 +1093,8 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
 
     Public ReadOnly Property VenueName_ToolTip As String
         Get
-            Dim sAns As String = UserDefinedToolTip("ContactName")
-            If sAns = "" Then sAns = "Enter ContactName"
+            Dim sAns As String = UserDefinedToolTip(NameOf(VenueName))
+            If sAns = "" Then sAns = "Enter VenueName"
             VenueName_ToolTip = sAns
         End Get
     End Property
