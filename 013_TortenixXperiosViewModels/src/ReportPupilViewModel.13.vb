@@ -705,7 +705,7 @@ Partial Public Class ReportPupilViewModel
     Get
       If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-      Return Me.ReportPeriod_ReportPeriodLK?.ServiceType
+      Return If(Me.ReportPeriod_ReportPeriodLK?.ServiceType, Guid.Empty)
 
     End Get
   End Property
