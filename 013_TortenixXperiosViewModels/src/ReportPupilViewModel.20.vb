@@ -512,7 +512,7 @@ Partial Public Class ReportPupilViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
-            Return TuitionApplicant_TuitionApplicantLK?.Activity
+            Return If(TuitionApplicant_TuitionApplicantLK?.Activity, Guid.Empty)
         End Get
     End Property
     Public ReadOnly Property TuitionApplicant_Activity_Label As String
