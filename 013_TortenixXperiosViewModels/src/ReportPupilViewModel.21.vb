@@ -44,7 +44,7 @@ Partial Public Class ReportPupilViewModel
                 Return 1
             Else
                 ' The null-conditional call avoids dereferencing a missing applicant lookup.
-                Return Me.TuitionApplicant_TuitionApplicantLK?.Discount
+                Return If(Me.TuitionApplicant_TuitionApplicantLK?.Discount, 0D)
             End If
         End Get
     End Property
