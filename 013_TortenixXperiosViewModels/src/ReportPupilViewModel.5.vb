@@ -437,7 +437,7 @@ Partial Public Class ReportPupilViewModel
                     Case CInt(ContactModel.ContactCategoryEnum.Debtor)
                         strFormatted = "Debtor"
                     Case CInt(ContactModel.ContactCategoryEnum.Creditor)
-                        strFormatted = "Crediror"
+                        strFormatted = "Creditor"
                     Case CInt(ContactModel.ContactCategoryEnum.School)
                         strFormatted = "School"
                     Case CInt(ContactModel.ContactCategoryEnum.Centre)
