@@ -311,7 +311,7 @@ Partial Public Class ReportPupilViewModel
                 If ChangePropertyValue(ItemModel.GroupMemberID, value, NameOf(GroupMemberID)) Then
                     RaisePropertyChanged(NameOf(GroupMemberID))
                     RaisePropertyChanged(NameOf(GroupMemberID_Visible))
-                    RaisePropertyChanged("GroupMemberID_GroupMemberIDLK")
+                    RaisePropertyChanged("GroupMemberID_GroupMemberLK")
                     'raise events on any depedant properties
                 End If
                 ItemModel.MarkAsModified()
@@ -516,7 +516,7 @@ Partial Public Class ReportPupilViewModel
                 If ChangePropertyValue(ItemModel.ReportAuthorisedBy, value, NameOf(ReportAuthorisedBy)) Then
                     RaisePropertyChanged(NameOf(ReportAuthorisedBy))
                     RaisePropertyChanged(NameOf(ReportAuthorisedBy_Visible))
-                    RaisePropertyChanged("ReportAuthorisedBy_ReportAuthorisedByLK")
+                    RaisePropertyChanged("ReportAuthorisedBy_ContactLK")
                     'raise events on any depedant properties
                 End If
                 ItemModel.MarkAsModified()
