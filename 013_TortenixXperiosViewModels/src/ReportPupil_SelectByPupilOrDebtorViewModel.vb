@@ -561,7 +561,7 @@ Public Class ReportPupil_SelectByPupilOrDebtorViewModel
             If (value = False) Then
                 ReportAuthorisedBy = Nothing
             Else
-                ReportAuthorisedBy = Nothing
+                If Not ReportAuthorisedBy.HasValue Then ReportAuthorisedBy = Nothing
             End If
             ' The checkbox state and the field visibility both derive from ReportAuthorisedBy,
             ' so both bindings are refreshed.
