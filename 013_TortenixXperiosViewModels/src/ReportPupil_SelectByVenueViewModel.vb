@@ -108,7 +108,7 @@ Partial Public Class ReportPupil_SelectByVenueViewModel
                 Case False
                     ActivityPlan = Nothing
                 Case True
-                    ActivityPlan = Nothing
+                    If Not CurValue Then ActivityPlan = Nothing
             End Select
             ' Both notifications are raised on every assignment. The ActivityPlan setter raises
             ' its own notifications only when the value actually changed.
@@ -448,7 +448,7 @@ Partial Public Class ReportPupil_SelectByVenueViewModel
                 Case False
                     ReportAuthorisedBy = Nothing
                 Case True
-                    ReportAuthorisedBy = Nothing
+                    If Not CurValue Then ReportAuthorisedBy = Nothing
             End Select
             ' These notifications are raised on every assignment, not only when the approver
             ' changed.
