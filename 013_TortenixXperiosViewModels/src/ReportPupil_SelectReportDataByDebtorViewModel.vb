@@ -801,7 +801,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
         If value = False Then
             ReportAuthorisedBy = Nothing
         Else
-            ReportAuthorisedBy = Nothing
+            If Not ReportAuthorisedBy.HasValue Then ReportAuthorisedBy = Nothing
         End If
         
         RaisePropertyChanged("ReportAuthorisedBy_IsChecked")
