@@ -348,12 +348,12 @@ Public Class ReportPupil_SendNotificationsViewModel : Inherits Tortenix.Core.Vie
             ' state.
             Dim pValue As Boolean = Contact1ID.HasValue
             If value Then
-                Contact1ID = Nothing
+                If Not Contact1ID.HasValue Then Contact1ID = Nothing
             Else
                 Contact1ID = Nothing
             End If
-            ' The assignment above goes through the Contact1ID setter, which has already marked
-            ' the record. These lines only report the flag and the visibility that depends on it.
+            ' The assignment above goes through the Contact1ID setter, which, when it runs, has already
+            ' marked the record. These lines only report the flag and the visibility that depends on it.
             RaisePropertyChanged("Contact1ID_IsChecked")
             RaisePropertyChanged("Contact1ID_Visible")
             PropertyModified("Contact1ID_IsChecked", pValue, True)
