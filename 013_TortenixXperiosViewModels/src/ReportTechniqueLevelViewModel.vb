@@ -357,7 +357,7 @@ Partial Public Class ReportTechniqueLevelViewModel
     Public ReadOnly Property ReportLevel_Position As Int32
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return ReportLevel_ReportLevelLK?.Position
+            Return If(ReportLevel_ReportLevelLK?.Position, 0)
         End Get
     End Property
 
@@ -401,7 +401,7 @@ Partial Public Class ReportTechniqueLevelViewModel
     Public ReadOnly Property ReportLevel_NumericValue As Int32
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return ReportLevel_ReportLevelLK?.NumericValue
+            Return If(ReportLevel_ReportLevelLK?.NumericValue, 0)
         End Get
     End Property
 
