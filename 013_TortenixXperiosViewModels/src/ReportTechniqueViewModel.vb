@@ -755,7 +755,7 @@ Partial Public Class ReportTechniqueViewModel
             Dim LKVMToDelete As LKReportTechniqueViewModel = Nothing
             If LKReportTechniqueViewModelCollection IsNot Nothing Then
                 LKVMToDelete = LKReportTechniqueViewModelCollection.VMLK.Where(Function(vm) vm.ID = ReportTechnique).FirstOrDefault
-                Dim Lkp = LKVMToDelete.LKReportTechniqueModel
+                Dim Lkp = LKVMToDelete?.LKReportTechniqueModel
                 LKReportTechniqueViewModelCollection.VMLK.Remove(LKVMToDelete)
                 ' After removal, the current lookup is cleared when the filtered list is empty.
                 ' Otherwise the selection index is set to -1.
