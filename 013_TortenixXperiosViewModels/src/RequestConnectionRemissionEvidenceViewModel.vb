@@ -487,10 +487,11 @@ Public Class RequestConnectionRemissionEvidenceViewModel
             If Me.ItemModel IsNot Nothing Then
                 Dim OldValue As Guid = Me.ItemModel.RequestConnectionID
                 If Me.ChangePropertyValue(Me.ItemModel.RequestConnectionID, value, "RequestConnectionID") Then
+                    Me.m_RequestConnectionID_RequestConnectionLK = Nothing
                     Me.RaisePropertyChanged("RequestConnectionID")
                     ' Raised alongside the key so bindings on the related lookup name refresh when
                     ' the link changes.
-                    Me.RaisePropertyChanged("RequestConnectionID_RequestConnectionIDLK")
+                    Me.RaisePropertyChanged("RequestConnectionID_RequestConnectionLK")
                 End If
                 Me.ItemModel.MarkAsModified()
                 If Me.Attached Then
