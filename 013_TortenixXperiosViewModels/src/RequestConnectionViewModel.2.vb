@@ -250,7 +250,7 @@ Partial Public Class RequestConnectionViewModel
                     ' In View mode, visibility depends on whether HireRemission has a value,
                     ' so it is refreshed with the value.
                     RaisePropertyChanged(NameOf(HireRemission_Visible))
-                    RaisePropertyChanged("HireRemission_HireRemissionLK")
+                    RaisePropertyChanged(NameOf(HireRemission_RemissionLK))
                 End If
                 ' Runs even when the value did not change, so the item is always flagged after
                 ' an assignment.
