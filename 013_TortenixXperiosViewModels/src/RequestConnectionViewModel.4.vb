@@ -644,8 +644,8 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_ContactCategory As Int32
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            ' Nothing assigned to an Int32 gives 0, so with no linked plan this reads 0.
-            Return Me.ActivityPlan_ActivityPlanLK?.ContactCategory
+            ' With no linked plan this reads 0.
+            Return If(Me.ActivityPlan_ActivityPlanLK?.ContactCategory, 0)
         End Get
     End Property
 
@@ -729,8 +729,8 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_StartDate As DateTime
         Get
             If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
-            ' With no linked plan, Nothing converts to DateTime.MinValue.
-            Return Me.ActivityPlan_ActivityPlanLK?.StartDate
+            ' With no linked plan this reads DateTime.MinValue.
+            Return If(Me.ActivityPlan_ActivityPlanLK?.StartDate, DateTime.MinValue)
         End Get
     End Property
 
