@@ -171,7 +171,7 @@ Partial Public Class RequestConnectionViewModel
         Get
             ' The designer gets False, so the control renders without a loaded plan.
             If Bootstrapper.IsDesignMode Then Return False
-            Return ActivityPlan_ActivityPlanLK?.LinkedToTerms
+            Return If(ActivityPlan_ActivityPlanLK?.LinkedToTerms, False)
         End Get
     End Property
     Public ReadOnly Property ActivityPlan_LinkedToTerms_Label As String
@@ -210,7 +210,7 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_IgnoreBankHolidays As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return ActivityPlan_ActivityPlanLK?.IgnoreBankHolidays
+            Return If(ActivityPlan_ActivityPlanLK?.IgnoreBankHolidays, False)
         End Get
     End Property
     Public ReadOnly Property ActivityPlan_IgnoreBankHolidays_Label As String
@@ -251,7 +251,7 @@ Partial Public Class RequestConnectionViewModel
             ' LedgerCode is a plain Guid, not a Nullable, so the design value is the empty
             ' Guid and never Nothing.
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return ActivityPlan_ActivityPlanLK?.LedgerCode
+            Return If(ActivityPlan_ActivityPlanLK?.LedgerCode, Guid.Empty)
         End Get
     End Property
     Public ReadOnly Property ActivityPlan_LedgerCode_Label As String
