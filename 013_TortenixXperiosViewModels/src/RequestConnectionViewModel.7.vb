@@ -302,8 +302,6 @@ Partial Public Class RequestConnectionViewModel
           Return "None"
         Case 1
           Return "User"
-        ' Both 1024 and 32768 produce this same text, so the displayed name alone does not tell
-        ' the two codes apart.
         Case 1024
           Return "XperiosTeacher"
         Case 128
@@ -319,9 +317,9 @@ Partial Public Class RequestConnectionViewModel
         Case 32
           Return "Teacher"
         Case 32768
-          Return "XperiosTeacher"
+          Return "XperiosCustomer"
         Case 4
-          Return "Crediror"
+          Return "Creditor"
         Case 512
           Return "Pupil"
         Case 64
