@@ -342,7 +342,7 @@ Partial Public Class RequestConnectionViewModel
             If Me.ChangePropertyValue(Me.ItemModel.ContactID, value, "ContactID") Then
                 Me.RaisePropertyChanged("ContactID")
                 Me.RaisePropertyChanged("ContactID_Visible")
-                Me.RaisePropertyChanged("ContactID_ContactIDLK")
+                Me.RaisePropertyChanged("ContactID_ContactLK")
 
             End If
             Me.ItemModel.MarkAsModified()
