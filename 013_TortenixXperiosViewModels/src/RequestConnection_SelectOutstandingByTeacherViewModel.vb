@@ -197,7 +197,8 @@ Partial Public Class RequestConnection_SelectOutstandingByTeacherViewModel
             If Not IsChecked Then
                 Me.ContactID = New Nullable(Of System.Guid)
             Else
-                Me.ContactID = New Nullable(Of System.Guid)
+                ' Ticking keeps the chosen contact; only an empty box stays empty.
+                If Not Me.ContactID.HasValue Then Me.ContactID = New Nullable(Of System.Guid)
             End If
             Me.RaisePropertyChanged("ContactID_IsChecked")
             Me.RaisePropertyChanged("ContactID_Visible")
@@ -1216,7 +1217,8 @@ Partial Public Class RequestConnection_SelectOutstandingByTeacherViewModel
             If Not IsChecked Then
                 Me.SchoolID = New Nullable(Of System.Guid)
             Else
-                Me.SchoolID = New Nullable(Of System.Guid)
+                ' Ticking keeps the chosen school; only an empty box stays empty.
+                If Not Me.SchoolID.HasValue Then Me.SchoolID = New Nullable(Of System.Guid)
             End If
             Me.RaisePropertyChanged("SchoolID_IsChecked")
             Me.RaisePropertyChanged("SchoolID_Visible")
