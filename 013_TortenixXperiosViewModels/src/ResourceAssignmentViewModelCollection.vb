@@ -668,21 +668,27 @@ Public Class ResourceAssignmentViewModelCollection
 		Set(value As ResourceAssignmentViewModel)
 			If ChangePropertyValue(m_SelectedResourceAssignment, value) Then
 				RaisePropertyChanged(NameOf(SelectedResourceAssignment))
-				' The hire view model is loaded in the background without being awaited, so
-				' the setter returns at once. On later selections the loaded view model is
-				' made current instead of being loaded again.
+				' The hire view model is loaded without being awaited; it runs on the caller's
+				' context, and the setter returns at its first wait. On later selections the
+				' loaded view model is made current instead of being loaded again.
 				If SelectedResourceAssignment IsNot Nothing AndAlso SelectedResourceAssignment.IsHireAssignment Then
-					Task.Run(Async Function()
-								 If SelectedResourceAssignment.HireViewModel Is Nothing Then
-									 Await SelectedResourceAssignment.LoadHireLocalViewModelAsync
-									 SelectedResourceAssignment.RaisePropertyChanged(NameOf(SelectedResourceAssignment.HireViewModel))
-									 RefreshCollectionList()
-								 Else
-									 Await SelectedResourceAssignment.PupilActivityViewModelCollection.SetCurrentListItemAsync(SelectedResourceAssignment.HireViewModel)
-									 RefreshCollectionList()
-								 End If
-								 RaisePropertyChanged(NameOf(SelectedResourceAssignment))
-							 End Function)
+					Dim Selected = SelectedResourceAssignment
+					Dim LoadHire As Action = Async Sub()
+												 Try
+													 If Selected.HireViewModel Is Nothing Then
+														 Await Selected.LoadHireLocalViewModelAsync
+														 Selected.RaisePropertyChanged(NameOf(Selected.HireViewModel))
+														 RefreshCollectionList()
+													 Else
+														 Await Selected.PupilActivityViewModelCollection.SetCurrentListItemAsync(Selected.HireViewModel)
+														 RefreshCollectionList()
+													 End If
+													 RaisePropertyChanged(NameOf(SelectedResourceAssignment))
+												 Catch ex As Exception
+													 DisplayErrorMessage("Error Loading Hire", ex.Message)
+												 End Try
+											 End Sub
+					LoadHire()
 				End If
 			End If
 		End Set
