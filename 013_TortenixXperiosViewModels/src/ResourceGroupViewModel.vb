@@ -176,7 +176,7 @@ Partial Public Class ResourceGroupViewModel
                 If Me.ChangePropertyValue(Of Guid?)(Me.ItemModel.AdditionalInformationForm, value, "AdditionalInformationForm") Then
                     RaisePropertyChanged("AdditionalInformationForm")
                     RaisePropertyChanged("AdditionalInformationForm_Visible")
-                    RaisePropertyChanged("AdditionalInformationForm_AdditionalInformationFormLK")
+                    RaisePropertyChanged("AdditionalInformationForm_TortenixFormLK")
                 End If
                 Me.PropertyModified(Of Guid?)("AdditionalInformationForm", OldValue, True)
             End If
