@@ -474,7 +474,7 @@ Partial Public Class ResourceViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             End If
-            Return TeacherID_TeacherLK?.BlockAllCommunication
+            Return If(TeacherID_TeacherLK?.BlockAllCommunication, False)
         End Get
     End Property
     Public ReadOnly Property TeacherID_BlockAllCommunication_Label As String
