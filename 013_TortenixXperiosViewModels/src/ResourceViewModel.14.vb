@@ -157,8 +157,8 @@ Partial Public Class ResourceViewModel
 
             Case Else
                 ' On tabs 1 and 2, a command not handled above goes first to the activity list
-                ' and then to the ledger list. The ledger's reply is returned only when the
-                ' ledger handled the command.
+                ' and then to the ledger list. The reply of the list that handled the command is
+                ' returned.
                 Select Case SelectedTabIndex
                     Case 1, 2
                         Dim scr = Await PupilActivityViewModelCollection.ProcessCommandAsync(Param)
@@ -167,6 +167,8 @@ Partial Public Class ResourceViewModel
                             If scr.CommandProcessed Then
                                 Return scr
                             End If
+                        Else
+                            Return scr
                         End If
 
                 End Select
