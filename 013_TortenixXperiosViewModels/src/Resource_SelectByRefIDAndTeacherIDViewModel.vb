@@ -898,7 +898,8 @@ Public Class Resource_SelectByRefIDAndTeacherIDViewModel
       If Not value Then
         TeacherID = Nothing
       Else
-        TeacherID = Nothing
+        ' Ticking keeps the chosen teacher and fills in none; an empty box stays empty.
+        If Not TeacherID.HasValue Then TeacherID = Nothing
       End If
 
       ' These notifications and the PropertyModified call run even if TeacherID was already in
@@ -1015,7 +1016,8 @@ Public Class Resource_SelectByRefIDAndTeacherIDViewModel
       If Not value Then
         TuitionApplicant = Nothing
       Else
-        TuitionApplicant = Nothing
+        ' Ticking keeps the chosen applicant and fills in none; an empty box stays empty.
+        If Not TuitionApplicant.HasValue Then TuitionApplicant = Nothing
       End If
 
       RaisePropertyChanged("TuitionApplicant_IsChecked")
