@@ -1418,7 +1418,8 @@ Public Class Resource_SelectBySchoolIDViewModel
             If value = False Then
                 TuitionApplicant = Nothing
             Else
-                TuitionApplicant = Nothing
+                ' Ticking keeps the chosen applicant and fills in none; an empty box stays empty.
+                If Not TuitionApplicant.HasValue Then TuitionApplicant = Nothing
             End If
             RaisePropertyChanged("TuitionApplicant_IsChecked")
             RaisePropertyChanged("TuitionApplicant_Visible")
