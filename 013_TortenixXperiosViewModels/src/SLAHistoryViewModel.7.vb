@@ -748,7 +748,7 @@ Partial Public Class SLAHistoryViewModel
 	
 	''' <summary>
 	''' Unlike the other Guid fields, VATCode is declared as a non-nullable Guid, while the
-	''' value is read through ?. from the hire lookup.
+	''' value is read through ?. from the hire lookup; with no hire linked it reads Guid.Empty.
 	''' </summary>
 	<VSEditor("tblHire", "VATCode")>
 	Public ReadOnly Property HireID_VATCode As System.Guid
@@ -756,7 +756,7 @@ Partial Public Class SLAHistoryViewModel
 			' As with the other Guid fields, the designer gets a fixed placeholder Guid and no
 			' hire is read.
 			If Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
-			Return HireID_HireLK?.VATCode
+			Return If(HireID_HireLK?.VATCode, System.Guid.Empty)
 		End Get
 	End Property
 	
