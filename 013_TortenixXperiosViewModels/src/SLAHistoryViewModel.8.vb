@@ -154,7 +154,7 @@ Partial Public Class SLAHistoryViewModel
     Public ReadOnly Property HireID_Individual As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then Return False
-            Return HireID_HireLK?.Individual
+            Return If(HireID_HireLK?.Individual, False)
         End Get
     End Property
 
