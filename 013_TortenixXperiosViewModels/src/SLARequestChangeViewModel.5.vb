@@ -520,7 +520,7 @@ Partial Public Class SLARequestChangeViewModel
                     Case 32
                         f = "Teacher"
                     Case 32768
-                        f = "XperiosTeacher"
+                        f = "XperiosCustomer"
                     Case 4
                         f = "Crediror"
                     Case 512
