@@ -354,7 +354,7 @@ Partial Public Class SLARequestChangeViewModel
                 If ChangePropertyValue(Of Guid)(ItemModel.ContactID, value, "ContactID") Then
                     ' ContactID has no _Visible notification because its visibility never depends
                     ' on the value.
-                    RaisePropertyChanged("ContactID") : RaisePropertyChanged("ContactID_ContactIDLK")
+                    RaisePropertyChanged("ContactID") : RaisePropertyChanged("ContactID_ContactLK")
                 End If
                 ItemModel.MarkAsModified() : If Me.Attached = True Then Me.ParentCollection.Modified = True
                 Me.Modified = True
