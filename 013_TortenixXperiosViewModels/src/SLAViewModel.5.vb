@@ -90,7 +90,7 @@ Partial Public Class SLAViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.ContactID_ContactLK?.CustomerNo
+                Return If(Me.ContactID_ContactLK?.CustomerNo, 0)
             End If
         End Get
     End Property
@@ -394,7 +394,7 @@ Partial Public Class SLAViewModel
                 ' field still shows in the designer.
                 Return False
             Else
-                Return Me.SignedBy_ContactLK?.Individual
+                Return If(Me.SignedBy_ContactLK?.Individual, False)
             End If
         End Get
     End Property
