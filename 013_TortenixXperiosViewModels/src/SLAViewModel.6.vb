@@ -421,7 +421,7 @@ Partial Public Class SLAViewModel
                     Case 32
                         ReturnValue = "Teacher"
                     Case 32768
-                        ReturnValue = "XperiosTeacher"
+                        ReturnValue = "XperiosCustomer"
                     Case 4
                         ReturnValue = "Crediror"
                     Case 512
