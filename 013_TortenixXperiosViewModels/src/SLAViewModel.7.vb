@@ -187,7 +187,7 @@ Partial Public Class SLAViewModel
             ' as unset in design mode.
             If Bootstrapper.IsDesignMode Then Return Nothing
 
-            Return SignedBy_ContactLK?.UserArchive
+            Return If(SignedBy_ContactLK?.UserArchive, False)
         End Get
     End Property
 
@@ -228,7 +228,7 @@ Partial Public Class SLAViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return Nothing
 
-            Return SignedBy_ContactLK?.DebtorArchive
+            Return If(SignedBy_ContactLK?.DebtorArchive, False)
         End Get
     End Property
 
@@ -269,7 +269,7 @@ Partial Public Class SLAViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return Nothing
 
-            Return SignedBy_ContactLK?.SchoolArchive
+            Return If(SignedBy_ContactLK?.SchoolArchive, False)
         End Get
     End Property
 
@@ -310,7 +310,7 @@ Partial Public Class SLAViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return Nothing
 
-            Return SignedBy_ContactLK?.CentreArchive
+            Return If(SignedBy_ContactLK?.CentreArchive, False)
         End Get
     End Property
 
@@ -351,7 +351,7 @@ Partial Public Class SLAViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return Nothing
 
-            Return SignedBy_ContactLK?.TeacherArchive
+            Return If(SignedBy_ContactLK?.TeacherArchive, False)
         End Get
     End Property
 
@@ -392,7 +392,7 @@ Partial Public Class SLAViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return Nothing
 
-            Return SignedBy_ContactLK?.BookerArchive
+            Return If(SignedBy_ContactLK?.BookerArchive, False)
         End Get
     End Property
 
@@ -433,7 +433,7 @@ Partial Public Class SLAViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return Nothing
 
-            Return SignedBy_ContactLK?.PupilArchive
+            Return If(SignedBy_ContactLK?.PupilArchive, False)
         End Get
     End Property
 
@@ -474,7 +474,7 @@ Partial Public Class SLAViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return Nothing
 
-            Return SignedBy_ContactLK?.RepairerArchive
+            Return If(SignedBy_ContactLK?.RepairerArchive, False)
         End Get
     End Property
 
@@ -515,7 +515,7 @@ Partial Public Class SLAViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return Nothing
 
-            Return SignedBy_ContactLK?.CustomerArchive
+            Return If(SignedBy_ContactLK?.CustomerArchive, False)
         End Get
     End Property
 
@@ -602,7 +602,7 @@ Partial Public Class SLAViewModel
             ' visible in the designer.
             If Bootstrapper.IsDesignMode Then Return 1
 
-            Return SignedBy_ContactLK?.CustomerNo
+            Return If(SignedBy_ContactLK?.CustomerNo, 0)
         End Get
     End Property
 
