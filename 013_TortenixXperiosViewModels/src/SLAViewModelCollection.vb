@@ -69,15 +69,17 @@ Public Class SLAViewModelCollection
                     Next
                     AcademicYearLK = AcademicYearList
                 Else
-                    ' On failure the lookup becomes an empty list rather than Nothing, and no
+                    ' On failure the lookup becomes an empty list rather than Nothing, and the
                     ' error is shown.
                     AcademicYearLK = New List(Of LKAcademicYearViewModel)
+                    BaseViewModel.DisplayErrorMessage("Error Loading AcademicYear Lookup", ServerReply.ErrorContext.ToString(), True)
                 End If
                 RaisePropertyChanged("AvailableAcademicYearLK")
                 RaisePropertyChanged("AcademicYear_DisplayName")
+                If Not ServerReply.Success Then Return False
             End If
-            ' Set even when the server call failed or nothing was loaded, so a failed academic
-            ' year lookup is not retried. A dependency view model loads nothing itself because its
+            ' Not reached when the server call failed, so a failed academic year lookup is
+            ' retried. A dependency view model loads nothing itself because its
             ' getters read the parent's lists.
             LookupsLoaded = True
         End If
@@ -542,14 +544,16 @@ Public Class SLAViewModelCollection
         ' edited, it drops back to view mode and the newly selected item takes over edit mode.
         If OriginalListViewModel IsNot Nothing AndAlso OriginalListViewModel.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
             OriginalListViewModel.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode
-            NewListViewModel.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode
+            If NewListViewModel IsNot Nothing Then
+                NewListViewModel.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode
 
-            ' The item load is started and not awaited. The selection change continues without
-            ' waiting for it, and its reply is not examined.
-            Task.Run(Async Function()
-                         Dim ServerReply = Await NewListViewModel.EnsureItemLoadedAsync()
-                     End Function
-            )
+                ' The item load is started and not awaited. The selection change continues without
+                ' waiting for it, and its reply is not examined.
+                Task.Run(Async Function()
+                             Dim ServerReply = Await NewListViewModel.EnsureItemLoadedAsync()
+                         End Function
+                )
+            End If
         End If
         Return MyBase.BeforeCurrentListViewModelChanged(OriginalListViewModel, NewListViewModel)
     End Function
@@ -823,10 +827,15 @@ Public Class SLAViewModelCollection
                 Return New CommandReplyContext(True)
             Case "ReleaseSLA"
                 Dim ServerReply = Await CurrentListViewModel.EnsureItemLoadedAsync
+                If Not ServerReply.Success Then Return ServerReply.ToCommandReplyContext(True)
                 ' Release sets status "R" and sends the signing request in the same step. Marking
                 ' the root modified lets UpdateListAsync save the new status.
                 CurrentListViewModel.Status = "R"
                 ServerReply = Await CurrentListViewModel.SendSLASignRequestAsync()
+                If Not ServerReply.Success Then
+                    CurrentListViewModel.Status = "P"
+                    Return ServerReply.ToCommandReplyContext(True)
+                End If
                 RootViewModel.Modified = True
                 ToolbarCoordinator.RefreshToolbarOnce()
 
