@@ -78,6 +78,11 @@ Public Class ScheduleViewModel
             For Each BankHolidayDate As Date In DiaryManager.BankHolidayDates(CType(XperiosViewModel.CurrentConfiguration.EducationSystem, Models.ConfigurationModel.EducationSystemEnum), 2025)
                 XperiosViewModel.BankHolidayModelList.Add(New Models.BankHolidayModel With {.BankHoliday = Guid.NewGuid, .HolidayDate = BankHolidayDate})
             Next
+            For BankHolidayYear As Integer = 2026 To XperiosViewModel.AcademicYearEnd.Year
+                For Each BankHolidayDate As Date In DiaryManager.BankHolidayDates(CType(XperiosViewModel.CurrentConfiguration.EducationSystem, Models.ConfigurationModel.EducationSystemEnum), BankHolidayYear)
+                    XperiosViewModel.BankHolidayModelList.Add(New Models.BankHolidayModel With {.BankHoliday = Guid.NewGuid, .HolidayDate = BankHolidayDate})
+                Next
+            Next
         End If
 
         Return New ServerReplyContext
