@@ -99,6 +99,8 @@ Partial Public Class SchoolViewModel
 				' is loaded at most once.
 				If ActivityPlanViewModelCollection.SLALoaded.Contains(SchoolID) = False Then
 					lvResult = Await ActivityPlanViewModelCollection.LoadSLAsAsync(SchoolID)
+					' LoadSLAsAsync has already shown the failure.
+					If lvResult.Success = False Then Return
 					' With no academic year chosen, the SLA whose academic year number matches the current
 					' academic year number is selected. If none matches, Nothing is passed.
 					If ActivityPlanViewModelCollection.AcademicYear = Nothing Then
