@@ -366,7 +366,7 @@ Partial Public Class SchoolViewModel
                 If ChangePropertyValue(ItemModel.Manager, Value, "Manager") Then
                     RaisePropertyChanged("Manager")
                     RaisePropertyChanged("Manager_Visible")
-                    RaisePropertyChanged("Manager_ManagerLK")
+                    RaisePropertyChanged("Manager_TeacherLK")
                 End If
                 PropertyModified(Of Guid?)("Manager", tmpPreviousValue, True)
             End If
