@@ -146,7 +146,7 @@ Partial Public Class SchoolViewModel
     Public ReadOnly Property Prospectus_Assignable As Boolean ' Fk_Fk_ProspectusProspectusFkGuid_Assignable '
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Prospectus_ProspectusLK?.Assignable
+            Return If(Prospectus_ProspectusLK?.Assignable, False)
         End Get
     End Property
     Public ReadOnly Property Prospectus_Assignable_Label As String ' Fk_Fk_ProspectusProspectusFkGuid_Assignable '
@@ -181,7 +181,7 @@ Partial Public Class SchoolViewModel
     Public ReadOnly Property Prospectus_BusinessType As Guid ' Fk_Fk_ProspectusProspectusFkGuid_BusinessType '
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Prospectus_ProspectusLK?.BusinessType
+            Return If(Prospectus_ProspectusLK?.BusinessType, Guid.Empty)
         End Get
     End Property
     Public ReadOnly Property Prospectus_BusinessType_Label As String ' Fk_Fk_ProspectusProspectusFkGuid_BusinessType '
@@ -420,7 +420,7 @@ Partial Public Class SchoolViewModel
     Public ReadOnly Property SchoolType_SchoolYearFrom As Integer ' Fk_Fk_SchoolTypeSchoolTypeFkGuid_SchoolYearFrom '
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return SchoolType_SchoolTypeLK?.SchoolYearFrom
+            Return If(SchoolType_SchoolTypeLK?.SchoolYearFrom, 0)
         End Get
     End Property
     Public ReadOnly Property SchoolType_SchoolYearFrom_Label As String ' Fk_Fk_SchoolTypeSchoolTypeFkGuid_SchoolYearFrom '
@@ -456,7 +456,7 @@ Partial Public Class SchoolViewModel
     Public ReadOnly Property SchoolType_SchoolYearTo As Integer ' Fk_Fk_SchoolTypeSchoolTypeFkGuid_SchoolYearTo '
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return SchoolType_SchoolTypeLK?.SchoolYearTo
+            Return If(SchoolType_SchoolTypeLK?.SchoolYearTo, 0)
         End Get
     End Property
     Public ReadOnly Property SchoolType_SchoolYearTo_Label As String ' Fk_Fk_SchoolTypeSchoolTypeFkGuid_SchoolYearTo '
