@@ -73,6 +73,7 @@ Implements IContactTypeViewModel, IActivityClientViewModel
     Public ReadOnly Property SelectedAlternativeTermBreak As KeyValuePair(Of SchoolModel.AlternativeTermBreakEnum, String)
         Get
             ' If no entry matches, FirstOrDefault yields a default pair whose Value is Nothing.
+            If (Not AlternativeTermBreak.HasValue) Then Return Nothing
             Return AlternativeTermBreakEnums.Where(Function(x) x.Key = CType(AlternativeTermBreak, SchoolModel.AlternativeTermBreakEnum)).FirstOrDefault
         End Get
     End Property
