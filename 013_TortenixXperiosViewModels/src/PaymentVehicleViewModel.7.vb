@@ -117,7 +117,8 @@ Partial Public Class PaymentVehicleViewModel
             If Not value Then
                 PaymentScheduleLine10 = Nothing
             Else
-                PaymentScheduleLine10 = Nothing
+                ' Ticking keeps the stored link; only an empty box stays empty.
+                If Not PaymentScheduleLine10.HasValue Then PaymentScheduleLine10 = Nothing
             End If
 
             ' Raised on every toggle. The inner setter raises PaymentScheduleLine10 and its
@@ -225,7 +226,8 @@ Partial Public Class PaymentVehicleViewModel
             If Not value Then
                 PaymentScheduleLine11 = Nothing
             Else
-                PaymentScheduleLine11 = Nothing
+                ' Ticking keeps the stored link; only an empty box stays empty.
+                If Not PaymentScheduleLine11.HasValue Then PaymentScheduleLine11 = Nothing
             End If
 
             RaisePropertyChanged("PaymentScheduleLine11_IsChecked")
@@ -328,7 +330,8 @@ Partial Public Class PaymentVehicleViewModel
             If Not value Then
                 PaymentScheduleLine12 = Nothing
             Else
-                PaymentScheduleLine12 = Nothing
+                ' Ticking keeps the stored link; only an empty box stays empty.
+                If Not PaymentScheduleLine12.HasValue Then PaymentScheduleLine12 = Nothing
             End If
 
             RaisePropertyChanged("PaymentScheduleLine12_IsChecked")
@@ -429,7 +432,8 @@ Partial Public Class PaymentVehicleViewModel
             If Not value Then
                 PaymentScheduleLine2 = Nothing
             Else
-                PaymentScheduleLine2 = Nothing
+                ' Ticking keeps the stored link; only an empty box stays empty.
+                If Not PaymentScheduleLine2.HasValue Then PaymentScheduleLine2 = Nothing
             End If
 
             RaisePropertyChanged("PaymentScheduleLine2_IsChecked")
@@ -530,7 +534,8 @@ Partial Public Class PaymentVehicleViewModel
             If Not value Then
                 PaymentScheduleLine3 = Nothing
             Else
-                PaymentScheduleLine3 = Nothing
+                ' Ticking keeps the stored link; only an empty box stays empty.
+                If Not PaymentScheduleLine3.HasValue Then PaymentScheduleLine3 = Nothing
             End If
 
             RaisePropertyChanged("PaymentScheduleLine3_IsChecked")
@@ -631,7 +636,8 @@ Partial Public Class PaymentVehicleViewModel
             If Not value Then
                 PaymentScheduleLine4 = Nothing
             Else
-                PaymentScheduleLine4 = Nothing
+                ' Ticking keeps the stored link; only an empty box stays empty.
+                If Not PaymentScheduleLine4.HasValue Then PaymentScheduleLine4 = Nothing
             End If
 
             RaisePropertyChanged("PaymentScheduleLine4_IsChecked")
@@ -732,7 +738,8 @@ Partial Public Class PaymentVehicleViewModel
             If Not value Then
                 PaymentScheduleLine5 = Nothing
             Else
-                PaymentScheduleLine5 = Nothing
+                ' Ticking keeps the stored link; only an empty box stays empty.
+                If Not PaymentScheduleLine5.HasValue Then PaymentScheduleLine5 = Nothing
             End If
 
             RaisePropertyChanged("PaymentScheduleLine5_IsChecked")
@@ -833,7 +840,8 @@ Partial Public Class PaymentVehicleViewModel
             If Not value Then
                 PaymentScheduleLine6 = Nothing
             Else
-                PaymentScheduleLine6 = Nothing
+                ' Ticking keeps the stored link; only an empty box stays empty.
+                If Not PaymentScheduleLine6.HasValue Then PaymentScheduleLine6 = Nothing
             End If
 
             RaisePropertyChanged("PaymentScheduleLine6_IsChecked")

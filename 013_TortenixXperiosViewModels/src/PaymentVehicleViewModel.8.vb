@@ -220,7 +220,8 @@ Partial Public Class PaymentVehicleViewModel
             If Not value Then
                 PaymentScheduleLine8 = Nothing
             Else
-                PaymentScheduleLine8 = Nothing
+                ' Ticking keeps the stored link; only an empty box stays empty.
+                If Not PaymentScheduleLine8.HasValue Then PaymentScheduleLine8 = Nothing
             End If
             RaisePropertyChanged(NameOf(PaymentScheduleLine8_IsChecked))
             RaisePropertyChanged(NameOf(PaymentScheduleLine8_Visible))
@@ -326,7 +327,8 @@ Partial Public Class PaymentVehicleViewModel
             If Not value Then
                 PaymentScheduleLine9 = Nothing
             Else
-                PaymentScheduleLine9 = Nothing
+                ' Ticking keeps the stored link; only an empty box stays empty.
+                If Not PaymentScheduleLine9.HasValue Then PaymentScheduleLine9 = Nothing
             End If
             RaisePropertyChanged(NameOf(PaymentScheduleLine9_IsChecked))
             RaisePropertyChanged(NameOf(PaymentScheduleLine9_Visible))
@@ -432,7 +434,8 @@ Partial Public Class PaymentVehicleViewModel
             If Not value Then
                 PaymentTransaction = Nothing
             Else
-                PaymentTransaction = Nothing
+                ' Ticking keeps the stored link; only an empty box stays empty.
+                If Not PaymentTransaction.HasValue Then PaymentTransaction = Nothing
             End If
             RaisePropertyChanged(NameOf(PaymentTransaction_IsChecked))
             RaisePropertyChanged(NameOf(PaymentTransaction_Visible))
