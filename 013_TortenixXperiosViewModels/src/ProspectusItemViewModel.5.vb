@@ -740,7 +740,7 @@ Partial Public Class ProspectusItemViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                Return Activity_ActivityLK?.ActivityGroup
+                Return If(Activity_ActivityLK?.ActivityGroup, Guid.Empty)
             End If
         End Get
     End Property
@@ -839,7 +839,7 @@ Partial Public Class ProspectusItemViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Activity_ActivityLK?.RequiresSubjects
+                Return If(Activity_ActivityLK?.RequiresSubjects, False)
             End If
         End Get
     End Property
