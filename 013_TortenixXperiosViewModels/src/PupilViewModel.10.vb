@@ -673,7 +673,7 @@ Partial Public Class PupilViewModel
         Get
             Return If(Bootstrapper.IsDesignMode,
                       False,
-            Contact2ID_ContactLK?.UserArchive)
+            If(Contact2ID_ContactLK?.UserArchive, False))
         End Get
     End Property
     Public ReadOnly Property Contact2ID_UserArchive_Label() As String
@@ -708,7 +708,7 @@ Partial Public Class PupilViewModel
         Get
             Return If(Bootstrapper.IsDesignMode,
                       False,
-            Contact2ID_ContactLK?.DebtorArchive)
+            If(Contact2ID_ContactLK?.DebtorArchive, False))
         End Get
     End Property
     Public ReadOnly Property Contact2ID_DebtorArchive_Label() As String
@@ -741,7 +741,7 @@ Partial Public Class PupilViewModel
         Get
             Return If(Bootstrapper.IsDesignMode,
                       False,
-            Contact2ID_ContactLK?.SchoolArchive)
+            If(Contact2ID_ContactLK?.SchoolArchive, False))
         End Get
     End Property
     Public ReadOnly Property Contact2ID_SchoolArchive_Label() As String
@@ -777,7 +777,7 @@ Partial Public Class PupilViewModel
         Get
             Return If(Bootstrapper.IsDesignMode,
                       False,
-            Contact2ID_ContactLK?.CentreArchive)
+            If(Contact2ID_ContactLK?.CentreArchive, False))
         End Get
     End Property
 #End Region

@@ -61,7 +61,7 @@ Partial Public Class PupilViewModel
             ' Returns a fixed value before touching Contact2ID_ContactLK, so the designer can
             ' render the card without a loaded contact.
             If Bootstrapper.IsDesignMode Then Return False
-            Return Contact2ID_ContactLK?.TeacherArchive
+            Return If(Contact2ID_ContactLK?.TeacherArchive, False)
         End Get
     End Property
 #Region "Contact2ID_TeacherArchive_Label"
@@ -102,7 +102,7 @@ Partial Public Class PupilViewModel
     Public ReadOnly Property Contact2ID_BookerArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Contact2ID_ContactLK?.BookerArchive
+            Return If(Contact2ID_ContactLK?.BookerArchive, False)
         End Get
     End Property
 #Region "Contact2ID_BookerArchive_Label"
@@ -143,7 +143,7 @@ Partial Public Class PupilViewModel
     Public ReadOnly Property Contact2ID_PupilArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Contact2ID_ContactLK?.PupilArchive
+            Return If(Contact2ID_ContactLK?.PupilArchive, False)
         End Get
     End Property
 #Region "Contact2ID_PupilArchive_Label"
@@ -184,7 +184,7 @@ Partial Public Class PupilViewModel
     Public ReadOnly Property Contact2ID_RepairerArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Contact2ID_ContactLK?.RepairerArchive
+            Return If(Contact2ID_ContactLK?.RepairerArchive, False)
         End Get
     End Property
 #Region "Contact2ID_RepairerArchive_Label"
@@ -225,7 +225,7 @@ Partial Public Class PupilViewModel
     Public ReadOnly Property Contact2ID_CustomerArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Contact2ID_ContactLK?.CustomerArchive
+            Return If(Contact2ID_ContactLK?.CustomerArchive, False)
         End Get
     End Property
 #Region "Contact2ID_CustomerArchive_Label"
@@ -319,7 +319,7 @@ Partial Public Class PupilViewModel
             ' The design value 1 is not zero, so the Edit-mode rule shows the field in the
             ' designer.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Contact2ID_ContactLK?.CustomerNo
+            Return If(Contact2ID_ContactLK?.CustomerNo, 0)
         End Get
     End Property
 #Region "Contact2ID_CustomerNo_Label"
