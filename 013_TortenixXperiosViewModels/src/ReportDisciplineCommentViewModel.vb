@@ -387,7 +387,7 @@ Partial Public Class ReportDisciplineCommentViewModel
 			If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 			' These read from the selected lookup entry, so they change only when the selection
 			' changes.
-			Return [ReportComment_ReportCommentLK]?.ReportCommentCategory
+			Return If([ReportComment_ReportCommentLK]?.ReportCommentCategory, Guid.Empty)
 		End Get
 	End Property
 	Public ReadOnly Property [ReportComment_ReportCommentCategory_Label] As String
