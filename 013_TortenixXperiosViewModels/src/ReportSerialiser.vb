@@ -701,10 +701,11 @@ Public Class ReportSerialiser
         ' Tortenix.Insight names, to find the area or sub-area the formula belongs to.
         writer.WriteAttributeString("ReportElementType", Formula.ReportElement.GetType.ToString)
 
-        ' Only Boolean-typed formulas carry a Default and the formula text. Other formula types
-        ' are written with element name, property and type alone.
+        ' Only Boolean-typed formulas carry a Default; every formula carries its formula text.
         If Formula.DataType Is GetType(Boolean) Then
             writer.WriteAttributeString("Default", Formula.DefaultValue.ToString)
+            writer.WriteCData(Formula.FormulaText)
+        Else
             writer.WriteCData(Formula.FormulaText)
         End If
 
