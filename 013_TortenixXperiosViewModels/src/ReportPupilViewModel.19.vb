@@ -345,7 +345,7 @@ Partial Public Class ReportPupilViewModel
       If Bootstrapper.IsDesignMode Then
         Return Guid.Parse("00000000-0000-0000-0000-000000000000")
       Else
-        Return TuitionApplicant_TuitionApplicantLK?.ServiceType
+        Return If(TuitionApplicant_TuitionApplicantLK?.ServiceType, Guid.Empty)
       End If
     End Get
   End Property
@@ -384,7 +384,7 @@ Partial Public Class ReportPupilViewModel
       If Bootstrapper.IsDesignMode Then
         Return Guid.Parse("00000000-0000-0000-0000-000000000000")
       Else
-        Return TuitionApplicant_TuitionApplicantLK?.VenueContactID
+        Return If(TuitionApplicant_TuitionApplicantLK?.VenueContactID, Guid.Empty)
       End If
     End Get
   End Property
@@ -509,7 +509,7 @@ Partial Public Class ReportPupilViewModel
       If Bootstrapper.IsDesignMode Then
         Return CDate("01-Jan-2000")
       Else
-        Return TuitionApplicant_TuitionApplicantLK?.ApplicationDateTime
+        Return If(TuitionApplicant_TuitionApplicantLK?.ApplicationDateTime, Date.MinValue)
       End If
     End Get
   End Property

@@ -364,7 +364,7 @@ Partial Public Class ReportPupilViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             End If
-            Return TuitionApplicant_TuitionApplicantLK?.HireRequired
+            Return If(TuitionApplicant_TuitionApplicantLK?.HireRequired, False)
         End Get
     End Property
     Public ReadOnly Property TuitionApplicant_HireRequired_Label As String
@@ -760,7 +760,7 @@ Partial Public Class ReportPupilViewModel
                 ' designer and passes the grid non-zero test.
                 Return 1
             End If
-            Return TuitionApplicant_TuitionApplicantLK?.Bursary1Amt
+            Return If(TuitionApplicant_TuitionApplicantLK?.Bursary1Amt, 0D)
         End Get
     End Property
     ''' <summary>
@@ -877,7 +877,7 @@ Partial Public Class ReportPupilViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return 1
             End If
-            Return TuitionApplicant_TuitionApplicantLK?.Bursary2Amt
+            Return If(TuitionApplicant_TuitionApplicantLK?.Bursary2Amt, 0D)
         End Get
     End Property
     Public ReadOnly Property TuitionApplicant_Bursary2Amt_Formatted As String
