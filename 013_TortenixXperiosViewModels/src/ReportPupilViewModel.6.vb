@@ -833,10 +833,9 @@ Partial Public Class ReportPupilViewModel
       If Bootstrapper.IsDesignMode Then
         Return Guid.Parse("00000000-0000-0000-0000-000000000000")
       Else
-        ' If no delegate is loaded, the null-conditional Guid? result is converted to Guid's
-        ' default on return, because this property is not nullable. Callers never receive
-        ' Nothing here.
-        Return EventDelegate_EventDelegateLK?.EventID
+        ' If no delegate is loaded, the null-conditional Guid? result is Nothing, and If turns it
+        ' into Guid's default, because this property is not nullable.
+        Return If(EventDelegate_EventDelegateLK?.EventID, Guid.Empty)
       End If
     End Get
   End Property

@@ -63,7 +63,7 @@ Partial Public Class ReportPupilViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return EventDelegate_EventDelegateLK?.DelegateType3Qty
+                Return If(EventDelegate_EventDelegateLK?.DelegateType3Qty, 0)
             End If
         End Get
     End Property
@@ -100,7 +100,7 @@ Partial Public Class ReportPupilViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return EventDelegate_EventDelegateLK?.DelegateType4Qty
+                Return If(EventDelegate_EventDelegateLK?.DelegateType4Qty, 0)
             End If
         End Get
     End Property
@@ -257,7 +257,7 @@ Partial Public Class ReportPupilViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return EventDelegate_EventDelegateLK?.Discount
+                Return If(EventDelegate_EventDelegateLK?.Discount, 0D)
             End If
         End Get
     End Property
@@ -427,7 +427,7 @@ Partial Public Class ReportPupilViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                Return EventDelegate_EventDelegateLK?.VATCode
+                Return If(EventDelegate_EventDelegateLK?.VATCode, Guid.Empty)
             End If
         End Get
     End Property
@@ -502,7 +502,7 @@ Partial Public Class ReportPupilViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                Return EventDelegate_EventDelegateLK?.ServiceType
+                Return If(EventDelegate_EventDelegateLK?.ServiceType, Guid.Empty)
             End If
         End Get
     End Property
@@ -539,7 +539,7 @@ Partial Public Class ReportPupilViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                Return EventDelegate_EventDelegateLK?.AcademicYear
+                Return If(EventDelegate_EventDelegateLK?.AcademicYear, Guid.Empty)
             End If
         End Get
     End Property
@@ -616,7 +616,7 @@ Partial Public Class ReportPupilViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return EventDelegate_EventDelegateLK?.ServiceTypeCategory
+                Return If(EventDelegate_EventDelegateLK?.ServiceTypeCategory, CByte(0))
             End If
         End Get
     End Property
@@ -727,7 +727,7 @@ Partial Public Class ReportPupilViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return EventDelegate_EventDelegateLK?.BlockAllCommunication
+                Return If(EventDelegate_EventDelegateLK?.BlockAllCommunication, False)
             End If
         End Get
     End Property
