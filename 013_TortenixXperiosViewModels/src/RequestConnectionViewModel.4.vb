@@ -563,7 +563,7 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_ServiceType As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Me.ActivityPlan_ActivityPlanLK?.ServiceType
+            Return If(Me.ActivityPlan_ActivityPlanLK?.ServiceType, Guid.Empty)
         End Get
     End Property
 
@@ -841,7 +841,7 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_Activity As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Me.ActivityPlan_ActivityPlanLK?.Activity
+            Return If(Me.ActivityPlan_ActivityPlanLK?.Activity, Guid.Empty)
         End Get
     End Property
 
