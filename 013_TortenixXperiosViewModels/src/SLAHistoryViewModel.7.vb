@@ -326,7 +326,7 @@ Partial Public Class SLAHistoryViewModel
 		Get
 			' In the designer a fixed False is returned, so the hire lookup is never read.
 			If Bootstrapper.IsDesignMode = True Then Return False
-			Return HireID_HireLK?.LinkedHire
+			Return If(HireID_HireLK?.LinkedHire, False)
 		End Get
 	End Property
 	Public ReadOnly Property HireID_LinkedHire_Label As String
@@ -365,7 +365,7 @@ Partial Public Class SLAHistoryViewModel
 	Public ReadOnly Property HireID_ResourcesAssigned As Boolean
 		Get
 			If Bootstrapper.IsDesignMode = True Then Return False
-			Return HireID_HireLK?.ResourcesAssigned
+			Return If(HireID_HireLK?.ResourcesAssigned, False)
 		End Get
 	End Property
 	Public ReadOnly Property HireID_ResourcesAssigned_Label As String
@@ -643,7 +643,7 @@ Partial Public Class SLAHistoryViewModel
 			' In the designer a fixed False is returned, so the delivery flag shows as
 			' unticked.
 			If Bootstrapper.IsDesignMode = True Then Return False
-			Return HireID_HireLK?.DeliveryOffered
+			Return If(HireID_HireLK?.DeliveryOffered, False)
 		End Get
 	End Property
 	Public ReadOnly Property HireID_DeliveryOffered_Label As String
@@ -678,7 +678,7 @@ Partial Public Class SLAHistoryViewModel
 	Public ReadOnly Property HireID_DeliveryRequired As Boolean
 		Get
 			If Bootstrapper.IsDesignMode = True Then Return False
-			Return HireID_HireLK?.DeliveryRequired
+			Return If(HireID_HireLK?.DeliveryRequired, False)
 		End Get
 	End Property
 	Public ReadOnly Property HireID_DeliveryRequired_Label As String
@@ -715,7 +715,7 @@ Partial Public Class SLAHistoryViewModel
 			' In the designer a fixed False is returned, so the deposit flag shows as
 			' unticked.
 			If Bootstrapper.IsDesignMode = True Then Return False
-			Return HireID_HireLK?.DepositRequired
+			Return If(HireID_HireLK?.DepositRequired, False)
 		End Get
 	End Property
 	Public ReadOnly Property HireID_DepositRequired_Label As String

@@ -282,7 +282,7 @@ Partial Public Class SLAHistoryViewModel
     Public ReadOnly Property HireID_DebtorBlockAllCommunication As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then Return False
-            Return HireID_HireLK?.DebtorBlockAllCommunication
+            Return If(HireID_HireLK?.DebtorBlockAllCommunication, False)
         End Get
     End Property
 
@@ -378,7 +378,7 @@ Partial Public Class SLAHistoryViewModel
         Get
             ' The design-mode category is a fixed placeholder. It is not a meaningful category.
             If Bootstrapper.IsDesignMode = True Then Return 1
-            Return HireID_HireLK?.ServiceTypeCategory
+            Return If(HireID_HireLK?.ServiceTypeCategory, 0)
         End Get
     End Property
 
