@@ -790,7 +790,7 @@ Partial Public Class SLAViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.ContactID_ContactLK?.Individual
+                Return If(Me.ContactID_ContactLK?.Individual, False)
             End If
         End Get
     End Property

@@ -270,7 +270,7 @@ Partial Public Class SLAViewModel
             ' The design-time sample is 1 rather than 0, so the Read-mode rule below, which
             ' treats 0 as empty, does not hide the field.
             If Bootstrapper.IsDesignMode Then Return 1.0F
-            Return ContactID_ContactLK?.Longitude
+            Return If(ContactID_ContactLK?.Longitude, 0)
         End Get
     End Property
     ''' <summary>
@@ -326,7 +326,7 @@ Partial Public Class SLAViewModel
         Get
             ' The design-time sample is non-zero for the same reason as the longitude.
             If Bootstrapper.IsDesignMode Then Return 1.0F
-            Return ContactID_ContactLK?.Latitude
+            Return If(ContactID_ContactLK?.Latitude, 0)
         End Get
     End Property
     Public ReadOnly Property ContactID_Latitude_Formatted As String
@@ -374,7 +374,7 @@ Partial Public Class SLAViewModel
             ' Returning 0 from a Boolean property converts to False, so the designer shows
             ' this flag unset.
             If Bootstrapper.IsDesignMode Then Return 0
-            Return ContactID_ContactLK?.BlockAllCommunication
+            Return If(ContactID_ContactLK?.BlockAllCommunication, False)
         End Get
     End Property
 
@@ -450,7 +450,7 @@ Partial Public Class SLAViewModel
     Public ReadOnly Property ContactID_Archive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return 0
-            Return ContactID_ContactLK?.Archive
+            Return If(ContactID_ContactLK?.Archive, False)
         End Get
     End Property
     Public ReadOnly Property ContactID_Archive_Label As String
@@ -551,7 +551,7 @@ Partial Public Class SLAViewModel
             ' The design-time value converts to False, the same as for every archive flag
             ' below.
             If Bootstrapper.IsDesignMode Then Return 0
-            Return ContactID_ContactLK?.UserArchive
+            Return If(ContactID_ContactLK?.UserArchive, False)
         End Get
     End Property
     Public ReadOnly Property ContactID_UserArchive_Label As String
@@ -585,7 +585,7 @@ Partial Public Class SLAViewModel
     Public ReadOnly Property ContactID_DebtorArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return 0
-            Return ContactID_ContactLK?.DebtorArchive
+            Return If(ContactID_ContactLK?.DebtorArchive, False)
         End Get
     End Property
     Public ReadOnly Property ContactID_DebtorArchive_Label As String
@@ -617,7 +617,7 @@ Partial Public Class SLAViewModel
     Public ReadOnly Property ContactID_SchoolArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return 0
-            Return ContactID_ContactLK?.SchoolArchive
+            Return If(ContactID_ContactLK?.SchoolArchive, False)
         End Get
     End Property
     Public ReadOnly Property ContactID_SchoolArchive_Label As String
@@ -649,7 +649,7 @@ Partial Public Class SLAViewModel
     Public ReadOnly Property ContactID_CentreArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return 0
-            Return ContactID_ContactLK?.CentreArchive
+            Return If(ContactID_ContactLK?.CentreArchive, False)
         End Get
     End Property
     Public ReadOnly Property ContactID_CentreArchive_Label As String
@@ -681,7 +681,7 @@ Partial Public Class SLAViewModel
     Public ReadOnly Property ContactID_TeacherArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return 0
-            Return ContactID_ContactLK?.TeacherArchive
+            Return If(ContactID_ContactLK?.TeacherArchive, False)
         End Get
     End Property
     Public ReadOnly Property ContactID_TeacherArchive_Label As String
@@ -713,7 +713,7 @@ Partial Public Class SLAViewModel
     Public ReadOnly Property ContactID_BookerArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return 0
-            Return ContactID_ContactLK?.BookerArchive
+            Return If(ContactID_ContactLK?.BookerArchive, False)
         End Get
     End Property
     Public ReadOnly Property ContactID_BookerArchive_Label As String
@@ -745,7 +745,7 @@ Partial Public Class SLAViewModel
     Public ReadOnly Property ContactID_PupilArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return 0
-            Return ContactID_ContactLK?.PupilArchive
+            Return If(ContactID_ContactLK?.PupilArchive, False)
         End Get
     End Property
     Public ReadOnly Property ContactID_PupilArchive_Label As String
@@ -777,7 +777,7 @@ Partial Public Class SLAViewModel
     Public ReadOnly Property ContactID_RepairerArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return 0
-            Return ContactID_ContactLK?.RepairerArchive
+            Return If(ContactID_ContactLK?.RepairerArchive, False)
         End Get
     End Property
     Public ReadOnly Property ContactID_RepairerArchive_Label As String
@@ -809,7 +809,7 @@ Partial Public Class SLAViewModel
     Public ReadOnly Property ContactID_CustomerArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return 0
-            Return ContactID_ContactLK?.CustomerArchive
+            Return If(ContactID_ContactLK?.CustomerArchive, False)
         End Get
     End Property
     Public ReadOnly Property ContactID_CustomerArchive_Label As String

@@ -256,7 +256,7 @@ Partial Public Class SLAViewModel
             If Bootstrapper.IsDesignMode Then
                 Return CDate("01-Jan-2000")
             Else
-                Return Me.SignedBy_ContactLK?.[CreatedDate]
+                Return If(Me.SignedBy_ContactLK?.[CreatedDate], Date.MinValue)
             End If
         End Get
     End Property
@@ -383,7 +383,7 @@ Partial Public Class SLAViewModel
                 ' the rule in SignedBy_ContactCategory_Visible. It also formats as "None".
                 Return 0
             Else
-                Return Me.SignedBy_ContactLK?.[ContactCategory]
+                Return If(Me.SignedBy_ContactLK?.[ContactCategory], 0)
             End If
         End Get
     End Property
@@ -870,7 +870,7 @@ Partial Public Class SLAViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.SignedBy_ContactLK?.[Longitude]
+                Return If(Me.SignedBy_ContactLK?.[Longitude], 0)
             End If
         End Get
     End Property
@@ -930,7 +930,7 @@ Partial Public Class SLAViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.SignedBy_ContactLK?.[Latitude]
+                Return If(Me.SignedBy_ContactLK?.[Latitude], 0)
             End If
         End Get
     End Property
@@ -987,7 +987,7 @@ Partial Public Class SLAViewModel
                 ' Design mode shows the flag as not set.
                 Return False
             Else
-                Return Me.SignedBy_ContactLK?.[BlockAllCommunication]
+                Return If(Me.SignedBy_ContactLK?.[BlockAllCommunication], False)
             End If
         End Get
     End Property
