@@ -834,8 +834,6 @@ Partial Public Class SLAViewModel
                     Case 1
                         s = "User"
                     Case 1024
-                        ' Both 1024 and 32768 produce this same text, so the formatted value
-                        ' alone cannot tell them apart.
                         s = "XperiosTeacher"
                     Case 128
                         s = "Prospect"
@@ -850,7 +848,7 @@ Partial Public Class SLAViewModel
                     Case 32
                         s = "Teacher"
                     Case 32768
-                        s = "XperiosTeacher"
+                        s = "XperiosCustomer"
                     Case 4
                         s = "Crediror"
                     Case 512
