@@ -30,7 +30,7 @@ Public Class PropertyFormula
   '== Constructors
   '============================================================================================================
   Public Sub New(ReportElement As ReportElement, PropertyName As String, DefaultValue As String, FormulaText As String)
-    MyBase.New(ReportElement, PropertyName, GetType(Boolean), DefaultValue, FormulaText)
+    MyBase.New(ReportElement, PropertyName, GetType(String), DefaultValue, FormulaText)
   End Sub
 
   Public Sub New(ReportElement As ReportElement, PropertyName As String, DefaultValue As String)
