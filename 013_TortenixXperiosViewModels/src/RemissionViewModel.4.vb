@@ -101,7 +101,7 @@ Partial Public Class RemissionViewModel
                 ' of this card shows as unchecked or off.
                 Return Nothing
             End If
-            Return Me.ServiceType_ServiceTypeLK?.ShowInCatalog
+            Return If(Me.ServiceType_ServiceTypeLK?.ShowInCatalog, False)
         End Get
     End Property
     Public ReadOnly Property ServiceType_ShowInCatalog_Label() As String
@@ -182,7 +182,7 @@ Partial Public Class RemissionViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return Nothing
             End If
-            Return Me.ServiceType_ServiceTypeLK?.RequestAdditionalContactsIfAdult
+            Return If(Me.ServiceType_ServiceTypeLK?.RequestAdditionalContactsIfAdult, False)
         End Get
     End Property
     Public ReadOnly Property ServiceType_RequestAdditionalContactsIfAdult_Label() As String
@@ -328,7 +328,7 @@ Partial Public Class RemissionViewModel
                 ' so the edit-mode rule shows the field and the formatted text reads "1".
                 Return CSng(1)
             End If
-            Return Me.ServiceType_ServiceTypeLK?.MultiActivityDiscountValue
+            Return If(Me.ServiceType_ServiceTypeLK?.MultiActivityDiscountValue, 0)
         End Get
     End Property
     Public ReadOnly Property ServiceType_MultiActivityDiscountValue_Formatted() As String
@@ -383,7 +383,7 @@ Partial Public Class RemissionViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return CSng(1)
             End If
-            Return Me.ServiceType_ServiceTypeLK?.MultiActivityAdultDiscount
+            Return If(Me.ServiceType_ServiceTypeLK?.MultiActivityAdultDiscount, 0)
         End Get
     End Property
     Public ReadOnly Property ServiceType_MultiActivityAdultDiscount_Formatted() As String
@@ -435,7 +435,7 @@ Partial Public Class RemissionViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return 1
             End If
-            Return Me.ServiceType_ServiceTypeLK?.MultiActivityDiscountMaxNo
+            Return If(Me.ServiceType_ServiceTypeLK?.MultiActivityDiscountMaxNo, 0)
         End Get
     End Property
     Public ReadOnly Property ServiceType_MultiActivityDiscountMaxNo_Label() As String
@@ -474,7 +474,7 @@ Partial Public Class RemissionViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return Nothing
             End If
-            Return Me.ServiceType_ServiceTypeLK?.SendWithdrawalEmail
+            Return If(Me.ServiceType_ServiceTypeLK?.SendWithdrawalEmail, False)
         End Get
     End Property
     Public ReadOnly Property ServiceType_SendWithdrawalEmail_Label() As String
@@ -512,7 +512,7 @@ Partial Public Class RemissionViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return Nothing
             End If
-            Return Me.ServiceType_ServiceTypeLK?.SendTransferEmail
+            Return If(Me.ServiceType_ServiceTypeLK?.SendTransferEmail, False)
         End Get
     End Property
     Public ReadOnly Property ServiceType_SendTransferEmail_Label() As String
@@ -548,7 +548,7 @@ Partial Public Class RemissionViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return Nothing
             End If
-            Return Me.ServiceType_ServiceTypeLK?.SendNextLessonEmail
+            Return If(Me.ServiceType_ServiceTypeLK?.SendNextLessonEmail, False)
         End Get
     End Property
     Public ReadOnly Property ServiceType_SendNextLessonEmail_Label() As String
@@ -584,7 +584,7 @@ Partial Public Class RemissionViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return Nothing
             End If
-            Return Me.ServiceType_ServiceTypeLK?.SendWithdrawalAndTransferToTeacherEmail
+            Return If(Me.ServiceType_ServiceTypeLK?.SendWithdrawalAndTransferToTeacherEmail, False)
         End Get
     End Property
     Public ReadOnly Property ServiceType_SendWithdrawalAndTransferToTeacherEmail_Label() As String
@@ -620,7 +620,7 @@ Partial Public Class RemissionViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return Nothing
             End If
-            Return Me.ServiceType_ServiceTypeLK?.SendResourceAssignedEmail
+            Return If(Me.ServiceType_ServiceTypeLK?.SendResourceAssignedEmail, False)
         End Get
     End Property
     Public ReadOnly Property ServiceType_SendResourceAssignedEmail_Label() As String

@@ -105,9 +105,9 @@ Partial Public Class RemissionViewModel
             If Bootstrapper.IsDesignMode = True Then Return Nothing
 
             ' The null-conditional access yields Nothing when no service type lookup is loaded.
-            ' Converted to Boolean this reads as False, so a missing lookup and an unticked
+            ' The property then reads False, so a missing lookup and an unticked
             ' setting return the same value.
-            Return Me.ServiceType_ServiceTypeLK?.DirectPurchase
+            Return If(Me.ServiceType_ServiceTypeLK?.DirectPurchase, False)
         End Get
     End Property
 
@@ -149,7 +149,7 @@ Partial Public Class RemissionViewModel
         Get
             If Bootstrapper.IsDesignMode = True Then Return Nothing
 
-            Return Me.ServiceType_ServiceTypeLK?.UseOfferProcess
+            Return If(Me.ServiceType_ServiceTypeLK?.UseOfferProcess, False)
         End Get
     End Property
 
@@ -190,7 +190,7 @@ Partial Public Class RemissionViewModel
         Get
             If Bootstrapper.IsDesignMode = True Then Return Nothing
 
-            Return Me.ServiceType_ServiceTypeLK?.ProgressSchedules
+            Return If(Me.ServiceType_ServiceTypeLK?.ProgressSchedules, False)
         End Get
     End Property
 
@@ -230,7 +230,7 @@ Partial Public Class RemissionViewModel
         Get
             If Bootstrapper.IsDesignMode = True Then Return Nothing
 
-            Return Me.ServiceType_ServiceTypeLK?.ProgressActivities
+            Return If(Me.ServiceType_ServiceTypeLK?.ProgressActivities, False)
         End Get
     End Property
 
@@ -270,7 +270,7 @@ Partial Public Class RemissionViewModel
         Get
             If Bootstrapper.IsDesignMode = True Then Return Nothing
 
-            Return Me.ServiceType_ServiceTypeLK?.ProgressActivitiesAutomatically
+            Return If(Me.ServiceType_ServiceTypeLK?.ProgressActivitiesAutomatically, False)
         End Get
     End Property
 
@@ -312,9 +312,9 @@ Partial Public Class RemissionViewModel
             ' visible.
             If Bootstrapper.IsDesignMode = True Then Return 1
 
-            ' When no service type lookup is loaded, the null-conditional result converts to 0 for
-            ' this Integer property. A 0 hides the field in View mode.
-            Return Me.ServiceType_ServiceTypeLK?.ProgressActivitiesReminderPeriod
+            ' When no service type lookup is loaded, this Integer property reads 0.
+            ' A 0 hides the field in View mode.
+            Return If(Me.ServiceType_ServiceTypeLK?.ProgressActivitiesReminderPeriod, 0)
         End Get
     End Property
 
@@ -356,8 +356,8 @@ Partial Public Class RemissionViewModel
         Get
             If Bootstrapper.IsDesignMode = True Then Return 1
 
-            ' With no lookup loaded, the null result converts to 0 for this Byte property.
-            Return Me.ServiceType_ServiceTypeLK?.ProgressActivitiesTimeLimit
+            ' With no lookup loaded, this Byte property reads 0.
+            Return If(Me.ServiceType_ServiceTypeLK?.ProgressActivitiesTimeLimit, 0)
         End Get
     End Property
 
@@ -397,9 +397,9 @@ Partial Public Class RemissionViewModel
         Get
             If Bootstrapper.IsDesignMode = True Then Return 1
 
-            ' With no lookup loaded this converts to 0, which
+            ' With no lookup loaded this reads 0, which
             ' ServiceType_StartDateOption_Formatted renders as an empty string.
-            Return Me.ServiceType_ServiceTypeLK?.StartDateOption
+            Return If(Me.ServiceType_ServiceTypeLK?.StartDateOption, 0)
         End Get
     End Property
 
@@ -527,7 +527,7 @@ Partial Public Class RemissionViewModel
         Get
             If Bootstrapper.IsDesignMode = True Then Return 1
 
-            Return Me.ServiceType_ServiceTypeLK?.StartDateOverrun
+            Return If(Me.ServiceType_ServiceTypeLK?.StartDateOverrun, 0)
         End Get
     End Property
 
@@ -686,7 +686,7 @@ Partial Public Class RemissionViewModel
             ' In design mode Nothing converts to False for a Boolean property.
             If Bootstrapper.IsDesignMode = True Then Return Nothing
 
-            Return Me.ServiceType_ServiceTypeLK?.AutoSchedule
+            Return If(Me.ServiceType_ServiceTypeLK?.AutoSchedule, False)
         End Get
     End Property
 
@@ -726,7 +726,7 @@ Partial Public Class RemissionViewModel
         Get
             If Bootstrapper.IsDesignMode = True Then Return Nothing
 
-            Return Me.ServiceType_ServiceTypeLK?.ProgressActivitiesDiscountsReApply
+            Return If(Me.ServiceType_ServiceTypeLK?.ProgressActivitiesDiscountsReApply, False)
         End Get
     End Property
 
@@ -766,7 +766,7 @@ Partial Public Class RemissionViewModel
         Get
             If Bootstrapper.IsDesignMode = True Then Return Nothing
 
-            Return Me.ServiceType_ServiceTypeLK?.IncludeTimeInOfferEmails
+            Return If(Me.ServiceType_ServiceTypeLK?.IncludeTimeInOfferEmails, False)
         End Get
     End Property
 
@@ -806,7 +806,7 @@ Partial Public Class RemissionViewModel
         Get
             If Bootstrapper.IsDesignMode = True Then Return Nothing
 
-            Return Me.ServiceType_ServiceTypeLK?.AllowOrganisations
+            Return If(Me.ServiceType_ServiceTypeLK?.AllowOrganisations, False)
         End Get
     End Property
 
@@ -846,7 +846,7 @@ Partial Public Class RemissionViewModel
         Get
             If Bootstrapper.IsDesignMode = True Then Return Nothing
 
-            Return Me.ServiceType_ServiceTypeLK?.AllowIndividuals
+            Return If(Me.ServiceType_ServiceTypeLK?.AllowIndividuals, False)
         End Get
     End Property
 
@@ -931,7 +931,7 @@ Partial Public Class RemissionViewModel
         Get
             If Bootstrapper.IsDesignMode = True Then Return Nothing
 
-            Return Me.ServiceType_ServiceTypeLK?.SendNewApplicationToTeacherEmail
+            Return If(Me.ServiceType_ServiceTypeLK?.SendNewApplicationToTeacherEmail, False)
         End Get
     End Property
 
