@@ -563,7 +563,7 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_ServiceType As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Me.ActivityPlan_ActivityPlanLK?.ServiceType
+            Return If(Me.ActivityPlan_ActivityPlanLK?.ServiceType, Guid.Empty)
         End Get
     End Property
 
@@ -644,8 +644,8 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_ContactCategory As Int32
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            ' Nothing assigned to an Int32 gives 0, so with no linked plan this reads 0.
-            Return Me.ActivityPlan_ActivityPlanLK?.ContactCategory
+            ' With no linked plan this reads 0.
+            Return If(Me.ActivityPlan_ActivityPlanLK?.ContactCategory, 0)
         End Get
     End Property
 
@@ -729,8 +729,8 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_StartDate As DateTime
         Get
             If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
-            ' With no linked plan, Nothing converts to DateTime.MinValue.
-            Return Me.ActivityPlan_ActivityPlanLK?.StartDate
+            ' With no linked plan this reads DateTime.MinValue.
+            Return If(Me.ActivityPlan_ActivityPlanLK?.StartDate, DateTime.MinValue)
         End Get
     End Property
 
@@ -841,7 +841,7 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_Activity As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Me.ActivityPlan_ActivityPlanLK?.Activity
+            Return If(Me.ActivityPlan_ActivityPlanLK?.Activity, Guid.Empty)
         End Get
     End Property
 
