@@ -81,7 +81,7 @@ Partial Public Class ParameterPortalViewModel
             End If
         End If
 
-        If FooterHTMLModified AndAlso (Not HeaderMediaHasChanged OrElse OperationReply.Success) Then
+        If FooterHTMLModified AndAlso OperationReply.Success Then
             Dim Manager As New AzureBlobManagerProxy
 
             ' An empty footer deletes the blob; a later load then shows an empty footer.

@@ -806,10 +806,7 @@ Partial Public Class RemissionViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
-            If ServiceType_ServiceTypeLK Is Nothing Then
-                Return 0
-            End If
-            Return ServiceType_ServiceTypeLK.ServiceTypeCategory
+            Return If(ServiceType_ServiceTypeLK?.ServiceTypeCategory, 0)
         End Get
     End Property
 

@@ -733,9 +733,9 @@ Partial Public Class ReportPupilViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return CDate("01-Jan-2000")
             End If
-            ' If no record is loaded, ?. gives Nothing. GetValueOrDefault turns that into the
-            ' default value, 01-Jan-0001 00:00, not an empty value.
-            Return (Me.EventDelegate_EventDelegateLK?.ApplicationDateTime).GetValueOrDefault()
+            ' If no record is loaded, ?. gives Nothing, which reads as Date.MinValue,
+            ' 01-Jan-0001 00:00, not an empty value.
+            Return If(Me.EventDelegate_EventDelegateLK?.ApplicationDateTime, Date.MinValue)
         End Get
     End Property
 

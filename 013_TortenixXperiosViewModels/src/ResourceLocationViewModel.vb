@@ -542,10 +542,8 @@ Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMas
             Dim VMLKRL As LKResourceLocationViewModel = Nothing
             If LKResourceLocationViewModelCollection IsNot Nothing Then
                 VMLKRL = LKResourceLocationViewModelCollection.VMLK.Where(Function(f As LKResourceLocationViewModel) f.LKResourceLocationModel.ResourceLocation = ResourceLocation).FirstOrDefault
-                If VMLKRL IsNot Nothing Then
-                    Dim LKModel = VMLKRL.LKResourceLocationModel
-                    LKResourceLocationViewModelCollection.VMLK.Remove(VMLKRL)
-                End If
+                Dim LKModel = VMLKRL?.LKResourceLocationModel
+                LKResourceLocationViewModelCollection.VMLK.Remove(VMLKRL)
                 ' When the filtered list is empty after removal the current entry is cleared;
                 ' otherwise the selection is set to -1.
                 If LKResourceLocationViewModelCollection.VMFilteredLK.Count = 0 Then

@@ -172,7 +172,7 @@ Partial Public Class SchoolViewModel
 
             If Not LKSchoolViewModelCollection Is Nothing Then
                 lVM = LKSchoolViewModelCollection.VMLK.Where(Function(items) items.Id = SchoolID).FirstOrDefault
-                Dim lLKModel As LKSchoolModel = If(lVM Is Nothing, Nothing, lVM.LKSchoolModel)
+                Dim lLKModel As LKSchoolModel = lVM?.LKSchoolModel
 
                 LKSchoolViewModelCollection.VMLK.Remove(lVM)
 
