@@ -367,10 +367,9 @@ Public Class QuerySelectorViewModel
             Next
         End Using
 
-        ' The filled lists are set only now, and the view is told again here in case the
-        ' setter raised nothing.
+        ' The filled lists are set only now; the view is told here.
         LKQueryViewModelList = NewLKQueryViewModelList
-        SectionList = NewSectionList
+        m_SectionList = NewSectionList
         RaisePropertyChanged("SectionList")
         Return New ServerReplyContext
     End Function
