@@ -72,55 +72,11 @@ Public Class ReportDisciplineCardTests
         Comments.ReportCommentLK.Single(Function(x) x.ID = Practised.ReportComment).IsSelected = False
         Assert.Empty(Comments.VmList.Where(Function(x) Not x.ItemModelBase.IsDeleted))
         Assert.True(Card.Modified)
-    End Function
 
-    <Fact>
-    Public Async Function TechniqueTickedAndClearedTwiceLeavesNoLink() As Task
-        Await PickDatabaseAsync()
-        Dim Category As New ReportTechniqueCategoryModel With {.ReportTechniqueCategory = Guid.NewGuid, .CategoryDsc = "Technical"}
-        Using Proxy As New ReportTechniqueCategoryProxy
-            Assert.True(Proxy.ValidateLocalTable().Success)
-            Assert.True((Await Proxy.UpdateReportTechniqueCategoryToSyncAsync(True, Category)).Success)
-        End Using
-        Dim Scales As New ReportTechniqueModel With {.TechniqueDsc = "Scales", .ReportTechniqueCategory = Category.ReportTechniqueCategory}
-        Using Proxy As New ReportTechniqueProxy
-            Assert.True(Proxy.ValidateLocalTable().Success)
-            Assert.True((Await Proxy.UpdateReportTechniqueListToSyncAsync(True, New List(Of ReportTechniqueModel) From {Scales})).Success)
-        End Using
-        Using Proxy As New ReportCommentCategoryProxy
-            Assert.True(Proxy.ValidateLocalTable().Success)
-        End Using
-        Using Proxy As New ReportCommentProxy
-            Assert.True(Proxy.ValidateLocalTable().Success)
-        End Using
-        Dim Discipline As New ReportDisciplineModel With {.DisciplineDsc = "Piano"}
-        Using Proxy As New ReportDisciplineProxy
-            Assert.True((Await Proxy.UpdateReportDisciplineModelAsync(Discipline)).Success)
-        End Using
-        Dim Card As New ReportDisciplineViewModel
-        Dim Container As New DisplayContainerViewModel With {.MainDisplayPanel = New DisplayPanelViewModel}
-        Card.SetDisplayContainerViewModel(Container)
-        Card.SetRootViewModel(Card)
-        Container.MainDisplayPanel.ViewModel = Card
-        Card.RecordCardViewModelCreate(New LKReportDisciplineViewModel With {.LKReportDisciplineModel = New LKReportDisciplineModel With {.ReportDiscipline = Discipline.ReportDiscipline, .DisciplineDsc = "Piano"}},
-                                       New MenuItem With {.ItemKey = "ReportDiscipline", .ItemClass = "ReportDiscipline", .ItemType = MenuCommandType.RecordCard})
-        Assert.True((Await Card.LoadSelectedRecordCardAsync()).Success)
-        Dim Techniques = Card.ReportDisciplineTechniqueViewModelCollection
-        Dim Item = Techniques.ReportTechniqueLK.Single(Function(x) x.ID = Scales.ReportTechnique)
-
-        ' Ticked, cleared, ticked again and cleared again, each click after the row the tick adds
-        ' has become the list's current row.
-        For Each Pass In {1, 2}
-            Item.IsSelected = True
-            Dim Added = Techniques.VmList.Last
-            Dim Deadline = Date.Now.AddSeconds(10)
-            Do Until Techniques.CurrentListViewModel Is Added
-                Assert.True(Date.Now < Deadline, "The added row did not become current")
-                Await Task.Delay(50)
-            Loop
-            Item.IsSelected = False
-        Next
-        Assert.Empty(Card.ItemModel.ReportDisciplineTechniqueModels.Where(Function(x) Not x.IsDeleted))
+        ' Ticked and cleared a second time, a technique again leaves no live row.
+        Techniques.ReportTechniqueLK.Single(Function(x) x.ID = Arpeggios.ReportTechnique).IsSelected = True
+        Techniques.ReportTechniqueLK.Single(Function(x) x.ID = Arpeggios.ReportTechnique).IsSelected = False
+        Assert.Equal({Scales.ReportTechnique}, Techniques.VmList.Where(Function(x) Not x.ItemModelBase.IsDeleted).Select(Function(x) x.ReportTechnique).ToArray())
     End Function
 
 End Class

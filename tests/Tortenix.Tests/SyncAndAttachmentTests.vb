@@ -65,7 +65,7 @@ Public Class SyncAndAttachmentTests
         Assert.DoesNotContain(Stale, Holidays)
         Assert.Contains(Holidays, Function(h) h.BankHoliday = Closure.BankHoliday AndAlso h.HolidayDate = Closure.HolidayDate)
         Assert.DoesNotContain(Holidays, Function(h) h.BankHoliday = NextYears.BankHoliday)
-        ' The English holidays of the academic years from 2021 to the current one come with them:
+        ' The English holidays of the academic years from 2021 to the next one come with them:
         ' Christmas 2021 falls on a Saturday and is kept on Monday 27 December, Boxing Day on
         ' Tuesday 28; Good Friday of 2026/27 on 26 March 2027.
         Assert.Contains(Holidays, Function(h) h.HolidayDate = New Date(2021, 12, 27))
