@@ -804,10 +804,13 @@ Public Class ReportDisciplineViewModel
                 Exit Function
             End If
 
-            If Not ReportDisciplineTechniqueViewModel Is Nothing Then
-                ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.VmList.Remove(ReportDisciplineTechniqueViewModel)
+            If ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.CurrentListViewModel Is Nothing Then
+                ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.VmList.Remove(CType(ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.CurrentListViewModel, ReportDisciplineTechniqueViewModel))
 
             End If
+            ' The current row above is set only after a delay, so the link row just deleted is
+            ' taken out of the list by itself.
+            ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.VmList.Remove(ReportDisciplineTechniqueViewModel)
 
 
         End If
