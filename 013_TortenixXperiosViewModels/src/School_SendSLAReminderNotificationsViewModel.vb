@@ -197,12 +197,12 @@ Public Class School_SendSLAReminderNotificationsViewModel
 	End Property
 	Public ReadOnly Property BusinessTelNo_ToolTip As String
 		Get
-			Const PropertyName As String = "EnquiryTelNo"
+			Const PropertyName As String = "BusinessTelNo"
 			Dim ToolTip As String
 
 			ToolTip = Me.UserDefinedToolTip(PropertyName)
 			If ToolTip = "" Then
-				ToolTip = "Enter EnquiryTelNo"
+				ToolTip = "Enter BusinessTelNo"
 			End If
 			Return ToolTip
 		End Get
@@ -859,7 +859,8 @@ Public Class School_SendSLAReminderNotificationsViewModel
 			If value = False Then
 				Me.SLA = Nothing
 			Else
-				Me.SLA = Nothing
+				' Ticking keeps the chosen SLA; only an empty box stays empty.
+				If Not Me.SLA.HasValue Then Me.SLA = Nothing
 			End If
 			Me.RaisePropertyChanged("SLA_IsChecked")
 			Me.RaisePropertyChanged("SLA_Visible")
