@@ -852,10 +852,9 @@ Public Class School_SendUnconfirmedLessonRemindersViewModel
 				Return CDate("01-Jan-2000")
 			Else
 				If Me.ItemModel IsNot Nothing Then
-					' Value throws InvalidOperationException when the model's StartDateTime is
-					' Nothing, so a model loaded without a start date cannot be read through this
-					' property.
-					Dim _StartDateTime As Date = Me.ItemModel.StartDateTime.Value
+					' When the model's StartDateTime is Nothing, the row reports Date.MinValue,
+					' which StartDateTime_Visible treats as empty.
+					Dim _StartDateTime As Date = Me.ItemModel.StartDateTime.GetValueOrDefault()
 
 					Return _StartDateTime
 				Else
@@ -867,11 +866,10 @@ Public Class School_SendUnconfirmedLessonRemindersViewModel
 		End Get
 		Set(value As Date)
 			If Me.ItemModel IsNot Nothing Then
-				Dim oldValue As Date = Me.ItemModel.StartDateTime.Value
+				Dim oldValue As Date = Me.ItemModel.StartDateTime.GetValueOrDefault()
 
-				' The getter and this line both read StartDateTime.Value, so the model's nullable
-				' StartDateTime must already hold a date before an edit; Value on an empty Date?
-				' throws InvalidOperationException.
+				' The getter and this line both read StartDateTime with GetValueOrDefault, so an
+				' empty model StartDateTime is reported as Date.MinValue.
 				If Me.ChangePropertyValue(Of Date?)(Me.ItemModel.StartDateTime, value, "StartDateTime") Then
 					Me.RaisePropertyChanged("StartDateTime")
 					' StartDateTime_Formatted is derived from StartDateTime, so bindings to it are
@@ -1375,7 +1373,7 @@ Public Class School_SendUnconfirmedLessonRemindersViewModel
 			Dim parentVM As New School_SendUnconfirmedLessonRemindersViewModelCollection
 
 			' The empty model's StartDateTime may have no value, and reading StartDateTime through
-			' this row outside design mode would then throw.
+			' this row outside design mode would then report Date.MinValue.
 			Dim vm As New School_SendUnconfirmedLessonRemindersViewModel(parentVM, True)
 			Dim model As New School_SendUnconfirmedLessonRemindersModel
 
