@@ -652,7 +652,8 @@ Partial Public Class ServiceRequestViewModel
             If Not Value Then
                 VenueID = YDefault
             Else
-                VenueID = YDefault
+                ' Ticking keeps the chosen venue; only an empty box stays empty.
+                If Not VenueID.HasValue Then VenueID = YDefault
             End If
             ' Raised on every assignment, not only on a change, because the checked state and
             ' visibility are both derived from VenueID.
