@@ -243,6 +243,7 @@ Public Class ServiceRequest_SelectWaitingBySchoolViewModel
                     ' never Nothing after an edit through here.
                     If ChangePropertyValue(ItemModel.ActivityDsc, value, "ActivityDsc") = True Then
                         RaisePropertyChanged("ActivityDsc")
+                        RaisePropertyChanged("ActivityDsc_Visible")
                     End If
                     ItemModel.MarkAsModified()
                     If Me.Attached = True Then
@@ -2289,17 +2290,15 @@ Public Class ServiceRequest_SelectWaitingBySchoolViewModel
     End Property
     Public Property DateApprovedByTeacher_IsChecked As Boolean
         Get
-            ' True while the date holds a value. That includes the default year-1 date stored
-            ' when the box is unchecked.
+            ' True while the date holds a value.
             Return DateApprovedByTeacher() IsNot Nothing
         End Get
         Set(value As Boolean)
             ' Captures the checked state before the assignment for PropertyModified.
             Dim bOldValue As Boolean = DateApprovedByTeacher() IsNot Nothing
             If value = False Then
-                ' Unchecking stores New System.DateTime, the default DateTime at year 1. That
-                ' value is not Nothing.
-                DateApprovedByTeacher = New System.DateTime
+                ' Unchecking clears the date to Nothing.
+                DateApprovedByTeacher = Nothing
             Else
                 ' Checking stores today's local date with the time cut to midnight, from
                 ' Date.Now.Date.
@@ -2318,8 +2317,7 @@ Public Class ServiceRequest_SelectWaitingBySchoolViewModel
                 Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Conditional
                     Select Case ViewMode
                         Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
-                            ' Only Nothing hides the date in View mode. The default year-1
-                            ' date still counts as present.
+                            ' Only Nothing hides the date in View mode.
                             If DateApprovedByTeacher Is Nothing Then
                                 Return False
                             Else
@@ -2709,15 +2707,15 @@ Public Class ServiceRequest_SelectWaitingBySchoolViewModel
     End Property
     Public Property FromDate_IsChecked As Boolean
         Get
-            ' True while FromDate holds a value, including the default year-1 date.
+            ' True while FromDate holds a value.
             Return FromDate() IsNot Nothing
         End Get
         Set(value As Boolean)
             ' Captures the checked state before the assignment.
             Dim bOldValue As Boolean = FromDate() IsNot Nothing
             If value = False Then
-                ' Unchecking stores the default DateTime (year 1), which is not Nothing.
-                FromDate = New System.DateTime
+                ' Unchecking clears the date to Nothing.
+                FromDate = Nothing
             Else
                 ' Checking stores today's local date at midnight.
                 FromDate = Date.Now.Date
@@ -4063,6 +4061,7 @@ Public Class ServiceRequest_SelectWaitingBySchoolViewModel
                     Dim oldValue As String = ItemModel.Title
                     If ChangePropertyValue(ItemModel.Title, value, "Title") = True Then
                         RaisePropertyChanged("Title")
+                        RaisePropertyChanged("Title_Visible")
                     End If
                     ItemModel.MarkAsModified()
                     If Me.Attached = True Then
