@@ -513,10 +513,8 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If ViewMode = enumViewMode.View Then
                         ' Booking type 0 is the code shown as "Individual", so in View mode under
-                        ' Notspecified a record booked as Individual has its booking type hidden
-                        ' unless the hook returns Show. Design mode also returns 0, so the same
-                        ' rule applies there.
-                        If ResourceServiceType_BookingType = 0 Then Return False Else Return True
+                        ' Notspecified the field is hidden only when no service type is linked.
+                        If ResourceServiceType_ServiceTypeLK Is Nothing Then Return False Else Return True
                     Else
                         Return True
                     End If
