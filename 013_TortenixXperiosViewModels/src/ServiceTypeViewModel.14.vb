@@ -353,7 +353,7 @@ Partial Public Class ServiceTypeViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return (False)
             Else
-                Return Me.AssistantManager_UserLK?.BlockAllCommunication
+                Return If(Me.AssistantManager_UserLK?.BlockAllCommunication, False)
             End If
         End Get
     End Property
