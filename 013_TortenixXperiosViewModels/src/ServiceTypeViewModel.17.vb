@@ -239,7 +239,7 @@ Partial Public Class ServiceTypeViewModel
                 Return Reply
             End If
 
-            If PupilAbsentSessionsMax > 3 Then
+            If PupilAbsentSessionsMax < 1 Or PupilAbsentSessionsMax > 3 Then
                 Reply.SetError("Pupil Absent Sessions Max", "Pupil Absent Sessions Max must be between  1 and 3", "")
                 Return Reply
             End If
