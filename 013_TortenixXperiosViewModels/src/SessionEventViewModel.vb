@@ -421,7 +421,7 @@ Partial Public Class SessionEventViewModel
     Public ReadOnly Property SessionID_UserID() As Guid
         Get
             If IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return SessionID_SessionLK?.UserID
+            Return If(SessionID_SessionLK?.UserID, Guid.Empty)
         End Get
     End Property
     Public ReadOnly Property SessionID_UserID_Label() As String
@@ -496,7 +496,7 @@ Partial Public Class SessionEventViewModel
     Public ReadOnly Property SessionID_StartDateTime() As Date
         Get
             If IsDesignMode Then Return "01-Jan-2000"
-            Return SessionID_SessionLK?.StartDateTime
+            Return If(SessionID_SessionLK?.StartDateTime, Date.MinValue)
         End Get
     End Property
 
