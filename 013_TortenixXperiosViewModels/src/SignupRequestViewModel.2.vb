@@ -811,7 +811,7 @@ Partial Public Class SignupRequestViewModel
     Public ReadOnly Property ContactID_CreatedDate As DateTime
         Get
             If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
-            Return ContactID_ContactLK?.CreatedDate
+            Return (ContactID_ContactLK?.CreatedDate).GetValueOrDefault()
         End Get
     End Property
 
@@ -961,7 +961,7 @@ Partial Public Class SignupRequestViewModel
         Get
             ' Design mode returns 0, which the View-mode rule treats as empty.
             If Bootstrapper.IsDesignMode Then Return 0
-            Return ContactID_ContactLK?.ContactCategory
+            Return (ContactID_ContactLK?.ContactCategory).GetValueOrDefault()
         End Get
     End Property
 
