@@ -444,7 +444,7 @@ Partial Public Class SignupRequestViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return 1.0
             End If
-            Return ContactID_ContactLK?.Longitude
+            Return If(ContactID_ContactLK?.Longitude, 0.0F)
         End Get
     End Property
 
@@ -521,7 +521,7 @@ Partial Public Class SignupRequestViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return 1.0
             End If
-            Return ContactID_ContactLK?.Latitude
+            Return If(ContactID_ContactLK?.Latitude, 0.0F)
         End Get
     End Property
 
