@@ -693,7 +693,7 @@ Partial Public Class SignupRequestViewModel
                 ' Return Nothing in a Boolean property gives False at design time.
                 Return Nothing
             Else
-                Return ContactID_ContactLK?.Individual
+                Return If(ContactID_ContactLK?.Individual, False)
             End If
         End Get
     End Property
