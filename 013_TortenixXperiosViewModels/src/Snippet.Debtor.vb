@@ -485,7 +485,7 @@ Public Class Debtor_SelectSLAHireViewModel
                     result = True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        If Charge = 0D Then
+                        If Charge.GetValueOrDefault() = 0D Then
                             result = False
                         Else
                             result = True
