@@ -513,8 +513,14 @@ Partial Public Class StudyItemViewModel
                 If Me.ChangePropertyValue(ItemModel.LedgerCode, value, "LedgerCode") = True Then
                     RaisePropertyChanged("LedgerCode")
                     ' Dependent ledger properties read through LedgerCode_LedgerCodeLK, so that
-                    ' name is raised with the key.
+                    ' name and the dependent names are raised with the key.
                     RaisePropertyChanged("LedgerCode_LedgerCodeLK")
+                    RaisePropertyChanged("LedgerCode_LedgerCodeDsc")
+                    RaisePropertyChanged("LedgerCode_LedgerCodeDsc_Visible")
+                    RaisePropertyChanged("LedgerCode_LedgerCodeRef_Visible")
+                    RaisePropertyChanged("LedgerCode_LedgerCodeType")
+                    RaisePropertyChanged("LedgerCode_LedgerCodeType_Formatted")
+                    RaisePropertyChanged("LedgerCode_LedgerCodeType_Visible")
                 End If
                 ItemModel.MarkAsModified()
                 If MyBase.Attached = True Then Me.ParentCollection.Modified = True
