@@ -79,7 +79,7 @@ Partial Public Class StudyMemberItemViewModel
             ' leaves Remission unset. Otherwise the first available entry is selected.
             If Not value Then
                 Remission = Nothing
-            ElseIf AvailableRemissionLK.Count = 0 Then
+            ElseIf AvailableRemissionLK Is Nothing OrElse AvailableRemissionLK.Count = 0 Then
                 BaseViewModel.DisplayMessage("Select " & Remission_Label, "No 'Remissions' found. Please close this form and define at least one 'Remission' in order to select this option")
             Else
                 Remission_RemissionLK = AvailableRemissionLK(0)
