@@ -48,6 +48,7 @@ Partial Public Class StudyMemberViewModel
                 Else
                     'Test previously selected one
                     If m_LeaveReason_LeaveReasonLK Is Nothing OrElse m_LeaveReason_LeaveReasonLK.ID <> LeaveReason Then
+                        m_LeaveReason_LeaveReasonLK = Nothing
 
                         'Perform a lookup
                         If ParentCollection Is Nothing = False Then
