@@ -159,7 +159,7 @@ Partial Public Class StudyMemberViewModel
 		Get
 			Dim oViewModel As LKPupilViewModel = Me.PupilID_PupilLK
 			' Design mode shows the flag as False.
-			Return If(Bootstrapper.IsDesignMode, False, oViewModel?.Contact1ShareInfoAllowed)
+			Return If(Bootstrapper.IsDesignMode, False, If(oViewModel?.Contact1ShareInfoAllowed, False))
 		End Get
 	End Property
 
@@ -206,7 +206,7 @@ Partial Public Class StudyMemberViewModel
 		Get
 			Dim oViewModel As LKPupilViewModel = Me.PupilID_PupilLK
 			' Design mode shows this flag as False, the same as the first contact's flag.
-			Return If(Bootstrapper.IsDesignMode, False, oViewModel?.Contact2ShareInfoAllowed)
+			Return If(Bootstrapper.IsDesignMode, False, If(oViewModel?.Contact2ShareInfoAllowed, False))
 		End Get
 	End Property
 
