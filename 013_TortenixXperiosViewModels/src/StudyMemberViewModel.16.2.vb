@@ -66,6 +66,7 @@ Partial Public Class StudyMemberViewModel
               ' The cached lookup is reused while its ID still matches Me.Study. Changing Study
               ' therefore forces a fresh linear search on the next read.
               If m_Study_StudyLK Is Nothing OrElse m_Study_StudyLK.ID <> Me.Study Then
+                  m_Study_StudyLK = Nothing
                   If Me.ParentCollection IsNot Nothing Then
                       ' The search stops at the first item whose ID matches, so with duplicate
                       ' IDs the earlier item wins.
