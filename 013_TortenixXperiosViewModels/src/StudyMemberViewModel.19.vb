@@ -504,6 +504,7 @@ Partial Public Class StudyMemberViewModel
                     ' The scan stops at the first item whose ID equals VATCode. If IDs repeat,
                     ' the earliest one in the list is used.
                     If m_VATCode_VATCodeLK Is Nothing OrElse m_VATCode_VATCodeLK.ID <> VATCode Then
+                        m_VATCode_VATCodeLK = Nothing
                         If ParentCollection IsNot Nothing Then
                             ' When the row belongs to a collection, the collection's shared
                             ' list is searched so all rows resolve against the same items.
