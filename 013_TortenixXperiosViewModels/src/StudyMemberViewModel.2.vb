@@ -328,6 +328,7 @@ Partial Public Class StudyMemberViewModel
                Dim oldValue As String = ItemModel.OfferInfo
                If Me.ChangePropertyValue(Of String)(ItemModel.OfferInfo, value, "OfferInfo") Then
                    RaisePropertyChanged("OfferInfo")
+                   RaisePropertyChanged("OfferInfo_Visible")
                End If
                ItemModel.MarkAsModified()
                If Attached Then
