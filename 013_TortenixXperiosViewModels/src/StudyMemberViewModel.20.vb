@@ -141,6 +141,7 @@ Partial Public Class StudyMemberViewModel
                 ' The cache is searched again only when it is empty or its ID no longer matches
                 ' ServiceType.
                 If m_ServiceType_ServiceTypeLK Is Nothing OrElse m_ServiceType_ServiceTypeLK.ID <> ServiceType Then
+                    m_ServiceType_ServiceTypeLK = Nothing
                     If ParentCollection IsNot Nothing Then
                         For Each vm In ParentCollection.ServiceTypeLK
                             If vm.ID = ServiceType Then
