@@ -67,6 +67,7 @@ Partial Public Class StudyMemberViewModel
                 If ChangePropertyValue(Me.ItemModel.OfferDate, value, "OfferDate") Then
                     RaisePropertyChanged("OfferDate")
                     RaisePropertyChanged("OfferDate_Formatted")
+                    RaisePropertyChanged("OfferDate_IsChecked")
                     ' In NotNull mode, visibility depends on whether OfferDate has a value, so
                     ' bindings must re-read it after every real change.
                     RaisePropertyChanged("OfferDate_Visible")
@@ -109,8 +110,8 @@ Partial Public Class StudyMemberViewModel
             ' date was already set. Unchecking clears it. Because the OfferDate setter runs, it
             ' also marks the record as modified.
             OfferDate = If(value, DateTime.Now.Date, CType(Nothing, DateTime?))
-            ' The OfferDate setter does not raise OfferDate_IsChecked. Code that assigns OfferDate
-            ' directly leaves any binding to this flag out of date until it is raised.
+            ' The OfferDate setter raises OfferDate_IsChecked only on a real change, so it is
+            ' raised here as well to keep any binding to this flag current.
             RaisePropertyChanged("OfferDate_IsChecked")
             RaisePropertyChanged("OfferDate_Visible")
             ' This records the flag change separately from the OfferDate change the setter has
@@ -185,6 +186,7 @@ Partial Public Class StudyMemberViewModel
                     Dim oldValue As String = Me.ItemModel.OfferInfo
                     If ChangePropertyValue(Me.ItemModel.OfferInfo, value, "OfferInfo") Then
                         RaisePropertyChanged("OfferInfo")
+                        RaisePropertyChanged("OfferInfo_Visible")
                     End If
                     ItemModel.MarkAsModified()
                     If Attached Then ParentCollection.Modified = True
@@ -517,8 +519,9 @@ Partial Public Class StudyMemberViewModel
                     Dim oldValue As String = Me.ItemModel.Status
                     If ChangePropertyValue(Me.ItemModel.Status, value, "Status") Then
                         RaisePropertyChanged("Status")
-                        ' Status_Visible is not re-raised here, so a binding to it does not
-                        ' refresh when the status changes from empty to set.
+                        ' Status_Visible is re-raised here, so a binding to it refreshes when
+                        ' the status changes from empty to set.
+                        RaisePropertyChanged("Status_Visible")
                         RaisePropertyChanged("Status_Formatted")
                     End If
                     ItemModel.MarkAsModified()
@@ -714,9 +717,8 @@ Partial Public Class StudyMemberViewModel
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 If Me.ItemModel IsNot Nothing Then
-                    ' This requires the model's Study to hold a value. Calling .Value on an empty
-                    ' nullable throws InvalidOperationException.
-                    Return Me.ItemModel.[Study].Value
+                    ' An empty model Study is returned as Guid.Empty.
+                    Return Me.ItemModel.[Study].GetValueOrDefault()
                 ElseIf LKStudyMemberViewModel IsNot Nothing Then
                     Return LKStudyMemberViewModel.GetValue(Of Guid)("Study")
                 Else
@@ -726,9 +728,8 @@ Partial Public Class StudyMemberViewModel
         End Get
         Set(ByVal value As Guid)
             If Me.ItemModel IsNot Nothing Then
-                ' The same rule applies to the setter. Assigning a Study fails before any change
-                ' if the model has none yet.
-                Dim oldValue As Guid = Me.ItemModel.[Study].Value
+                ' If the model has no Study yet, the previous value is logged as Nothing.
+                Dim oldValue As Guid? = Me.ItemModel.[Study]
                 If ChangePropertyValue(Me.ItemModel.[Study], value, "Study") Then
                     RaisePropertyChanged("Study")
                     RaisePropertyChanged("Study_StudyLK")
