@@ -652,14 +652,14 @@ Partial Public Class StudyMemberViewModel
         Get
             ' This getter has a side effect. When a debtor ID is set and the cached lookup is
             ' missing or belongs to another ID, it starts EnsureDebtor_DebtorLKLoadedAsync on
-            ' the thread pool and does not wait for it. The value returned is whatever was
-            ' cached at that moment, so the first read after Debtor changes gives Nothing or
-            ' the previous account.
+            ' the thread pool and does not wait for it. A lookup cached for another ID is
+            ' dropped first, so the first read after Debtor changes gives Nothing.
             If (Debtor.HasValue) Then
                 ' Debtor is known to have a value inside this branch, so the comparison always
                 ' gives a definite result. Any read that still finds the cache missing or
                 ' mismatched starts another load task.
                 If ((Me.m_Debtor_DebtorLK Is Nothing) OrElse (Me.m_Debtor_DebtorLK.ID <> Debtor)) Then
+                    Me.m_Debtor_DebtorLK = Nothing
                     Task.Run(AddressOf EnsureDebtor_DebtorLKLoadedAsync)
                 End If
             Else
