@@ -454,7 +454,7 @@ Partial Public Class StudyMemberViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
-            Return AuditionApplicant_AuditionApplicantLK?.TransValue
+            Return If(AuditionApplicant_AuditionApplicantLK?.TransValue, 0D)
         End Get
     End Property
     Public ReadOnly Property AuditionApplicant_TransValue_Formatted() As String
