@@ -937,11 +937,11 @@ Partial Public Class StudyMember_SelectReInvitesViewModel
   ''' </summary>
   Public ReadOnly Property PupilFirstName_ToolTip As String
     Get
-      'Get the custom User defined Tooltip for FirstName - defined in VS Editor
-      Dim tooltip As String = UserDefinedToolTip("FirstName")
+      'Get the custom User defined Tooltip for PupilFirstName - defined in VS Editor
+      Dim tooltip As String = UserDefinedToolTip("PupilFirstName")
 
       'If there is no custom Tooltip defined then get the default message
-      If tooltip = "" Then tooltip = "Enter FirstName"
+      If tooltip = "" Then tooltip = "Enter PupilFirstName"
 
       Return tooltip
 
