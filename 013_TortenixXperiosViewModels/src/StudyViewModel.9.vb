@@ -183,8 +183,10 @@ Partial Public Class StudyViewModel
 
                 Dim LKStudyModel As LKStudyModel
 
-                LKStudyModel = LKStudyViewModel.LKStudyModel
-                LKStudyViewModelCollection.VMLK.Remove(LKStudyViewModel)
+                If LKStudyViewModel IsNot Nothing Then
+                    LKStudyModel = LKStudyViewModel.LKStudyModel
+                    LKStudyViewModelCollection.VMLK.Remove(LKStudyViewModel)
+                End If
 
                 ' If nothing is left in the filtered list, the current entry is cleared. Otherwise
                 ' the selection is reset to -1, meaning none.
