@@ -114,7 +114,7 @@ Partial Public Class StudyWB
                 ' The apostrophe in the surname is doubled in the description, e.g. "O'Brien"
                 ' becomes "O''Brien".
                 Dim LastNameSplit() = Me.LastName.Split("'")
-                LastName = LastNameSplit(0) + "''" + LastNameSplit(1)
+                LastName = String.Join("''", LastNameSplit)
             End If
             ' For example "Piano With Anna Smith"; other lesson types give "Piano - G - Blue".
             Me.ActivityPlanDsc = Me.StudyItemDsc & " With " & Me.FirstName & " " & LastName
