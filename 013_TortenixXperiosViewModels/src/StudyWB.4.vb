@@ -125,6 +125,7 @@ Partial Public Class StudyWB
 
                             If Not DebtorContact.Success Then
                                 ErrorAction(XperiosLanguage.GetLanguageString("CommitFailedDebtor_Label", "Commit failed at debtor") & " " & DebtorContact.ErrorContext.Message)
+                                Return False
                             End If
 
                             Dim ExistingDebtor As DebtorModel = New DebtorModel With {.Debtor = ImportDebtor.Debtor, .AccountNo = ImportDebtor.AccountNo, .ContactModel = DebtorContact.Model}
@@ -313,13 +314,15 @@ Partial Public Class StudyWB
                         ' AcceptDate is the import time.
                         Dim NewMember As New StudyMemberModel With {.StudyMember = ImportMember.StudyMemberID, .Study = ImportMember.StudyID, .PupilID = ImportMember.PupilID, .InvoiceTransID = ImportMember.InvoiceTransID, .Debtor = ImportMember.DebtorID, .Status = "A", .AcceptDate = Date.Now, .LeaveRequestInfo = "", .LeaveReasonInfo = "", .VATCode = Parent.VatCode, .ApplicationRef = "", .Notes = "", .ChangeRequestInfo = "", .OfferInfo = "", .Tags = ""}
 
-                        If Not Bursary1ID = Guid.Empty Then
-                            NewMember.Bursary1 = Bursary1ID
+                        ' The bursaries and the balance are those of the member's own invoice.
+                        Dim MemberInvoice As ImportInvoice = InvoiceList.Cast(Of ImportInvoice).First(Function(Inv) Inv.TransID = ImportMember.InvoiceTransID)
+                        If Not MemberInvoice.Bursary1ID = Guid.Empty Then
+                            NewMember.Bursary1 = MemberInvoice.Bursary1ID
                         End If
-                        If Not Bursary2ID = Guid.Empty Then
-                            NewMember.Bursary2 = Bursary2ID
+                        If Not MemberInvoice.Bursary2ID = Guid.Empty Then
+                            NewMember.Bursary2 = MemberInvoice.Bursary2ID
                         End If
-                        If OutstandingBalance = 0 Then
+                        If MemberInvoice.OutstandingBalance = 0 Then
                             NewMember.Status = "P"
                         End If
                         NewMembers.Add(NewMember)
