@@ -348,7 +348,7 @@ Partial Public Class SubjectLanguageViewModel
 			Return m_LanguageLK
 		End Get
 		Set(Value As List(Of LKLanguageViewModel))
-			If Me.ChangePropertyValue(m_LanguageLK, Value, "") Then RaisePropertyChanged("Language")
+			If Me.ChangePropertyValue(m_LanguageLK, Value, "LanguageLK") Then RaisePropertyChanged("Language")
 		End Set
 	End Property
 
