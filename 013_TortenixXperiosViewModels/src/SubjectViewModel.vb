@@ -94,7 +94,7 @@ Partial Public Class SubjectViewModel
             Else
                 ' When no groups are available, the user gets a message and ResourceGroup stays
                 ' unchanged, but the change notifications below are still raised.
-                If Me.AvailableResourceGroupLK.Count = 0 Then
+                If Me.AvailableResourceGroupLK Is Nothing OrElse Me.AvailableResourceGroupLK.Count = 0 Then
                     Call DisplayMessage("Select " & ResourceGroup_Label, "No 'Resource Groups' found. Please close this form and define at least one 'Resource Group' in order to select this option")
                 Else
                     Me.ResourceGroup_ResourceGroupLK = Me.AvailableResourceGroupLK(0)
@@ -1288,7 +1288,11 @@ Partial Public Class SubjectViewModel
 
             Case "RefreshTranslation"
 
-                Await SyncTranslationsAsync()
+                Dim lSyncReplyContext As ServerReplyContext = Await SyncTranslationsAsync()
+
+                If lSyncReplyContext.Success = False Then
+                    DisplayErrorMessage("Refresh Translations", lSyncReplyContext.ErrorContext, True, Nothing)
+                End If
 
                 Return New CommandReplyContext(True)
 
@@ -1488,7 +1492,9 @@ Partial Public Class SubjectViewModel
                                         If lProspectusItemReplyContext.Model.VenueID.HasValue Then
                                             Using lContactProxy As New ContactProxy
                                                 Dim ContactReply As ServerLKModelReplyContext(Of LKContactModel) = Await lContactProxy.ContactLookupItemAsync(lProspectusItemReplyContext.Model.VenueID.Value)
-                                                lOnString = " at " & ContactReply.Model.ContactName
+                                                If ContactReply.Success AndAlso ContactReply.Model IsNot Nothing Then
+                                                    lOnString = " at " & ContactReply.Model.ContactName
+                                                End If
                                             End Using
                                         ElseIf lProspectusItemReplyContext.Model.Prospectus.HasValue Then
                                             Using lProspectusProxy As New ProspectusProxy
@@ -1623,6 +1629,11 @@ Partial Public Class SubjectViewModel
                             ' Each row is matched to its language model by Language to get the
                             ' LanguageCode the translator needs.
                             Dim lLanguageModel As LanguageModel = LanguageList.Where(Function(x) x.Language = lSubjectLanguageViewModel.Language).FirstOrDefault()
+
+                            If lLanguageModel Is Nothing Then
+                                UnitOfWork.IncrementProgress(1)
+                                Continue For
+                            End If
 
                             Dim lReplyContext As ServerObjectReplyContext(Of String) = Await lTranslatorProxy.TranslateTextAsync(lLanguageModel.LanguageCode, Me.SubjectDsc)
 
@@ -1784,11 +1795,15 @@ Partial Public Class SubjectViewModel
 
                     ReturnContext = Await BeforeUpdateUserCodeAsync.ConfigureAwait(False)
 
-                    Me.UpdateStages += 1
+                    If ReturnContext.Success Then
 
-                    ReturnContext = Await lSubjectProxy.UpdateSubjectModelAsync(Me.ItemModel).ConfigureAwait(False)
+                        Me.UpdateStages += 1
 
-                    Me.UpdateProgress += 1
+                        ReturnContext = Await lSubjectProxy.UpdateSubjectModelAsync(Me.ItemModel).ConfigureAwait(False)
+
+                        Me.UpdateProgress += 1
+
+                    End If
 
                     If ReturnContext.Success Then
 
