@@ -50,6 +50,7 @@ Partial Public Class SubsidyViewModel
             End If
         End Get
         Set(value As String)
+            m_SelectedSubsidyType = SelectedSubsidyType
             If ChangePropertyValue(m_SelectedSubsidyType, value, "") Then
                 RaisePropertyChanged("SelectedSubsidyType")
                 ' Matching is on the translated text. An unmatched string falls back to "P".
