@@ -35,8 +35,9 @@ Partial Public Class SystemManagerViewModel
                 ' reply must hold at least one academic year.
                 iCurrentAcademicYear = oReply.ModelList.Item(0).AcademicYear
             Else
-                ' A failed lookup ends the job without any message, so the diary rebuild never
+                ' A failed lookup shows its error and ends the job, so the diary rebuild never
                 ' runs with an empty Guid.
+                DisplayErrorMessage("Diarise", oReply.ErrorContext, True, Nothing)
                 Return
             End If
         End Using
