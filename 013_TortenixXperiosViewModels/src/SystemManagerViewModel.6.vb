@@ -15,7 +15,7 @@ Partial Public Class SystemManagerViewModel
 
 #Region "Methods"
     ''' <summary>
-    ''' Gives every group one stock picture from the group default images: the first whose name
+    ''' Gives every group without a picture one stock picture from the group default images: the first whose name
     ''' shares a keyword with the group description, otherwise a random one.
     ''' </summary>
     Private Async Function UpdateGroupImageAsync() As Task
@@ -69,6 +69,8 @@ Partial Public Class SystemManagerViewModel
 
                 For Each grp In lResourceGroupListResponse.ModelList
 
+                    If lExistingCodeList.Contains(String.Format("{0}", grp.GroupID)) Then Continue For
+
                     Me.InfoList.Add(String.Format("Processing {0}...", grp.GroupDsc))
 
                     Dim lAssignedImagebyte As Byte() = Nothing
@@ -91,8 +93,8 @@ Partial Public Class SystemManagerViewModel
                         lAssignedImagebyte = lkImageDict.Values.ElementAt(lrnd.Next(lkImageDict.Count))
                     End If
 
-                    ' The blob is named after the GroupID and overwritten, so rerunning
-                    ' replaces each group's picture.
+                    ' The blob is named after the GroupID; groups that already have one
+                    ' were skipped above.
                     Dim SaveResp = Await lProxy.SaveByteArrayAsync(AzureStoreAccountEnum.API, XperiosViewModel.CurrentCustomerModel.CustomerNo, "Media/Group", String.Format("{0}", grp.GroupID), lAssignedImagebyte, "image/jpeg", BlobCreateOptionEnum.Overwrite)
                     ' A failed upload is reported and the remaining groups are still
                     ' processed.
