@@ -147,7 +147,7 @@ Partial Public Class SystemManagerViewModel
                 .BlobContainerName = ContainerName,
                 .BlobName = BlobName,
                 .Resource = "b",
-                .StartsOn = DateTimeOffset.UtcNow,
+                .StartsOn = DateTimeOffset.MinValue,
                 .ExpiresOn = DateTimeOffset.UtcNow.AddMinutes(60)
             }
 
@@ -187,9 +187,10 @@ Partial Public Class SystemManagerViewModel
             End If
 
         Catch ex As Exception
-            ' Any exception, not only a connection failure, ends here with the same message
+            ' Any exception, not only a connection failure, ends here, is recorded in ErrorList
             ' and is not rethrown, so the caller goes on with the next blob.
-            DisplayErrorMessage("Transfer Blob", "Failed to connect to the old blob storage. Please check the connection string and try again.", True)
+            ErrorList.Add($"Failed to transfer blob {ID}: {ex.Message}")
+            DisplayErrorMessage("Transfer Blob", $"Failed to transfer blob {ID}: {ex.Message}", True)
         End Try
 
     End Function
