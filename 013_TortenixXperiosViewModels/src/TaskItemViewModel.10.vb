@@ -144,9 +144,9 @@ Partial Public Class TaskItemViewModel
                 Return False
             End If
 
-            ' Design mode has already returned above, so from here on the value always comes
-            ' from the assigned contact's lookup.
-            Return AssignedToContactID_ContactLK?.Individual
+            ' Design mode has already returned above, so from here on the value comes from the
+            ' assigned contact's lookup, or is False when no lookup is loaded.
+            Return If(AssignedToContactID_ContactLK?.Individual, False)
         End Get
     End Property
     Public ReadOnly Property AssignedToContactID_Individual_Label As String
