@@ -334,7 +334,7 @@ Partial Public Class TaskItemViewModel
 					Case ContactModel.ContactCategoryEnum.XperiosCustomer
 						fmtstring = "XperiosCustomer"
 					Case ContactModel.ContactCategoryEnum.Creditor
-						fmtstring = "Crediror"
+						fmtstring = "Creditor"
 					Case ContactModel.ContactCategoryEnum.Pupil
 						fmtstring = "Pupil"
 					Case ContactModel.ContactCategoryEnum.Booker
