@@ -659,6 +659,7 @@ Partial Public Class TaskItemViewModel
                 If Me.ChangePropertyValue(Me.ItemModel.RaisedDate, DirectCast(value, Date), "RaisedDate") Then
                     Me.RaisePropertyChanged("RaisedDate")
                     Me.RaisePropertyChanged("RaisedDate_Formatted")
+                    Me.RaisePropertyChanged("RaisedDate_Visible")
                 End If
                 Me.ItemModel.MarkAsModified()
                 If Me.Attached Then
