@@ -1346,7 +1346,7 @@ Partial Public Class TaskResultViewModel
             'remove LK record if it is present in the collection
             Dim lLKTaskResultViewModel As LKTaskResultViewModel = Nothing
             Dim lLKTaskResultModel As LKTaskResultModel
-            If LKTaskResultViewModelCollection IsNot Nothing Then
+            If LKTaskResultViewModelCollection IsNot Nothing AndAlso LKTaskResultViewModelCollection.VMLK IsNot Nothing Then
                 lLKTaskResultViewModel = LKTaskResultViewModelCollection.VMLK.Where(Function(f) f.ID = Me.TaskResult).FirstOrDefault
                 If lLKTaskResultViewModel IsNot Nothing Then
                     lLKTaskResultModel = lLKTaskResultViewModel.LKTaskResultModel
