@@ -650,8 +650,10 @@ Public Class TeacherActivityTypeViewModel
 
       If LKTeacherActivityTypeViewModelCollection IsNot Nothing Then
         OldVMLK = (From VMLK In LKTeacherActivityTypeViewModelCollection.VMLK Where VMLK.ID = Me.TeacherActivityType).FirstOrDefault
-        Dim OldLK As LKTeacherActivityTypeModel = OldVMLK.LKTeacherActivityTypeModel
-        LKTeacherActivityTypeViewModelCollection.VMLK.Remove(OldVMLK)
+        If OldVMLK IsNot Nothing Then
+          Dim OldLK As LKTeacherActivityTypeModel = OldVMLK.LKTeacherActivityTypeModel
+          LKTeacherActivityTypeViewModelCollection.VMLK.Remove(OldVMLK)
+        End If
         If (From VMLK In LKTeacherActivityTypeViewModelCollection.VMFilteredLK).Count = 0 Then
           Await LKTeacherActivityTypeViewModelCollection.SetCurrentLKViewModelAsync(Nothing)
         Else
