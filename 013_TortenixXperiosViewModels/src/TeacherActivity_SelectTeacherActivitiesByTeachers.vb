@@ -337,7 +337,12 @@ Public Class TeacherActivity_SelectTeacherActivitiesByTeacherViewModel
             ' The checked state is captured before Assessment is assigned, because assigning it
             ' changes HasValue.
             Dim OriginalValue As Boolean = Assessment.HasValue
-            If value Then Assessment = Nothing Else Assessment=Nothing
+            If value Then
+                ' Ticking keeps the chosen assessment; only an empty box stays empty.
+                If Not Assessment.HasValue Then Assessment = Nothing
+            Else
+                Assessment=Nothing
+            End If
             RaisePropertyChanged("Assessment_IsChecked")
             RaisePropertyChanged("Assessment_Visible")
             PropertyModified("Assessment_IsChecked", OriginalValue, True)
