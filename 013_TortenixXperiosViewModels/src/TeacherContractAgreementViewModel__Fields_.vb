@@ -200,7 +200,7 @@ Partial Public Class TeacherContractAgreementViewModel
             Else
                 ' If you check the box when no term is selectable, a message is shown and the
                 ' term stays empty. IsChecked then still reads False.
-                If (Me.AvailableAcademicYearTermLK.Count = 0) Then
+                If (Me.AvailableAcademicYearTermLK Is Nothing OrElse Me.AvailableAcademicYearTermLK.Count = 0) Then
                     DisplayMessage("Select " & Me.AcademicYearTerm_Label, "No 'Academic Year Terms' found. Please close this form and define at least one 'Academic Year Term' in order to select this option")
                 Else
                     ' Checking always selects the first available term, even if a term was
