@@ -1181,7 +1181,7 @@ Partial Public Class TeacherContractViewModel
                     ' differs from the open row; unchanged weeks extend that row.
                     If previous Is Nothing OrElse item.ContractTime <> previous.ContractTime OrElse item.ScheduledTime <> previous.WeeklyScheduledTime OrElse item.ClaimedTime <> previous.ClaimedTime Then
                         ' WeekNo is the array index + 1, matching the weekly rows.
-                        previous = New TeacherScheduleSummaryViewModel With {.WeekNo = index + 1, .WeekStart = item.WeekStart, .WeeklyScheduledTime = item.ScheduledTime, .ScheduledTime = item.ScheduledTime, .ScheduledFTE = item.ScheduledFTE, .ContractTime = item.ContractTime, .DirectedTime = item.DirectedTime, .ContractFTE = item.ContractFTE}
+                        previous = New TeacherScheduleSummaryViewModel With {.WeekNo = index + 1, .WeekStart = item.WeekStart, .WeeklyScheduledTime = item.ScheduledTime, .ScheduledTime = item.ScheduledTime, .ScheduledFTE = item.ScheduledFTE, .ContractTime = item.ContractTime, .DirectedTime = item.DirectedTime, .ContractFTE = item.ContractFTE, .ClaimedTime = item.ClaimedTime}
                         annualList.Add(previous)
                     End If
                 End If
@@ -1247,7 +1247,7 @@ Partial Public Class TeacherContractViewModel
         TotalClaimedTime = CInt(weeks.Sum(Function(x) x.ClaimedTime))
 
         ' allow a tolerance of 1% between the scheduled and contracted time
-        If ContractBasis_Salaried_Visible AndAlso Math.Abs(TotalScheduledTime - TotalContractTime) > TotalScheduledTime * 0.01 Then
+        If ContractBasis_Salaried_Visible AndAlso remainingWorkingWeeks > 0 AndAlso Math.Abs(TotalScheduledTime - TotalContractTime) > TotalScheduledTime * 0.01 Then
             ' The remaining scheduled time is spread over the remaining working weeks. 40000
             ' scheduled minutes, 20000 contracted before the change point and 20 remaining working
             ' weeks give 1000 minutes a week. For the tolerance above, 10000 scheduled against
