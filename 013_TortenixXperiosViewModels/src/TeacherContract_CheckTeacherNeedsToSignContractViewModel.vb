@@ -108,9 +108,9 @@ Partial Public Class TeacherContract_CheckTeacherNeedsToSignContractViewModel
             ' Captured before ChangePropertyValue writes the new value, because
             ' PropertyModified needs the previous value.
             Dim OldValue As Integer = ItemModel.Required
-            ' The flags and PropertyModified below run even when ChangePropertyValue
-            ' reports no change.
-            If ChangePropertyValue(ItemModel.Required, value, "Required") Then RaisePropertyChanged("Required")
+            ' The flags and PropertyModified below run only when ChangePropertyValue
+            ' reports a change.
+            If ChangePropertyValue(ItemModel.Required, value, "Required") Then RaisePropertyChanged("Required") Else Exit Property
             ItemModel.MarkAsModified()
             ' Only an attached item marks its parent collection as modified.
             If Attached Then ParentCollection.Modified = True
