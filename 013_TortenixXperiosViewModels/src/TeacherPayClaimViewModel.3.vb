@@ -105,7 +105,7 @@ Partial Public Class TeacherPayClaimViewModel
                 ' AvailableTeacherContractLK may come from GetAvailableLK, which takes
                 ' priority even when it returns an empty list, so this count can be zero while
                 ' TeacherContractLK itself has entries.
-                If Me.AvailableTeacherContractLK.Count = 0 Then
+                If Me.AvailableTeacherContractLK Is Nothing OrElse Me.AvailableTeacherContractLK.Count = 0 Then
                     DisplayMessage("Select " & Me.TeacherContract_Label, "No 'Teacher Contracts' found. Please close this form and define at least one 'Teacher Contract' in order to select this option")
                 Else
                     ' The contract is set through TeacherContract_TeacherContractLK, so it
@@ -762,8 +762,8 @@ Partial Public Class TeacherPayClaimViewModel
             If TeacherContractLK Is Nothing = False Then
                 Return FilterLookup(Of LKTeacherContractViewModel)("TeacherContract", TeacherContractLK)
             Else
-                ' This is Nothing when neither source has data, and TeacherContract_IsChecked
-                ' reads Count from this property.
+                ' This is Nothing when neither source has data, so TeacherContract_IsChecked
+                ' checks for Nothing before reading Count.
                 Return Nothing
             End If
         End Get
