@@ -437,6 +437,7 @@ Partial Public Class TeacherPayClaim_SelectPayClaimDatesViewModel
                 If ChangePropertyValue(Of Date)(ItemModel.PayClaimDate, value, "PayClaimDate") = True Then
                     RaisePropertyChanged("PayClaimDate")
                     RaisePropertyChanged("PayClaimDate_Formatted")
+                    RaisePropertyChanged("PayClaimDate_Visible")
                 End If
                 ItemModel.MarkAsModified()
                 If Me.Attached = True Then
