@@ -279,7 +279,7 @@ Partial Public Class TeacherPayClaim_SelectPayClaimProcessedViewModel
 
     Public ReadOnly Property LessonIncome_ToolTip As String
         Get
-            Dim result As String = Me.UserDefinedToolTip("Income")
+            Dim result As String = Me.UserDefinedToolTip("LessonIncome")
             If result = "" Then
                 result = ""
             End If
