@@ -113,10 +113,10 @@ Public Class TeacherPayClaim_SetPayProcessedViewModel
                     Return False
                 Case CheckVisibilityEnum.Visible
                     Return True
-                ' In edit mode a count of 0 hides the field and 3 shows it. In any other view mode
+                ' In view mode a count of 0 hides the field and 3 shows it. In any other view mode
                 ' the field is always shown.
                 Case CheckVisibilityEnum.ShowWhenData
-                    If Me.ViewMode = ViewModeEnum.EditMode Then
+                    If Me.ViewMode = ViewModeEnum.ViewMode Then
                         If RowsUpdated = 0 Then
                             Return False
                         Else
