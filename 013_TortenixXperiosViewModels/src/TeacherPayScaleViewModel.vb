@@ -656,7 +656,7 @@ Partial Public Class TeacherPayScaleViewModel
                 RaisePropertyChanged("SelectedPayScalePoint")
                 ' A default KeyValuePair has a Value of 0, so clearing the selection leaves the
                 ' stored PayScalePoint unchanged. Only a real point from 1 to 12 is written back.
-                If value.Value > 0 Then
+                If value.Value > 0 AndAlso value.Value <> PayScalePoint Then
                     PayScalePoint = value.Value
                     RaisePropertyChanged("PayScalePoint_Formatted")
                 End If
@@ -697,6 +697,7 @@ Partial Public Class TeacherPayScaleViewModel
     Private Async Function GetPayScalePointListAsync() As Task
         If Me.PayScale <> Guid.Empty Then
             Dim LKList = Await New PayScalePointProxy().PayScalePointLookupByPayScaleAsync(Me.PayScale)
+            If Not LKList.Success OrElse LKList.ModelList Is Nothing Then Return
             Dim MyPayScalePointList As New List(Of KeyValuePair(Of String, Double))
             Dim Latest As LKPayScalePointModel = Nothing
             ' A strict greater-than keeps the first row met when two rows share the same
@@ -712,7 +713,7 @@ Partial Public Class TeacherPayScaleViewModel
                         End If
                     End If
                 Next
-            Else
+            ElseIf LKList.ModelList.Count = 1 Then
                 Latest = LKList.ModelList(0)
             End If
 
@@ -721,18 +722,20 @@ Partial Public Class TeacherPayScaleViewModel
             ' values 1, 2 and 5. Each key is the display text, such as "Point 5 : " plus the
             ' amount formatted as currency in the current culture. Each value is the point number,
             ' which the SelectedPayScalePoint setter writes to the Byte PayScalePoint.
-            If Latest.PayScale01Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 1 : {0:c}", Latest.PayScale01Amt), 1))
-            If Latest.PayScale02Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 2 : {0:c}", Latest.PayScale02Amt), 2))
-            If Latest.PayScale03Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 3 : {0:c}", Latest.PayScale03Amt), 3))
-            If Latest.PayScale04Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 4 : {0:c}", Latest.PayScale04Amt), 4))
-            If Latest.PayScale05Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 5 : {0:c}", Latest.PayScale05Amt), 5))
-            If Latest.PayScale06Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 6 : {0:c}", Latest.PayScale06Amt), 6))
-            If Latest.PayScale07Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 7 : {0:c}", Latest.PayScale07Amt), 7))
-            If Latest.PayScale08Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 8 : {0:c}", Latest.PayScale08Amt), 8))
-            If Latest.PayScale09Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 9 : {0:c}", Latest.PayScale09Amt), 9))
-            If Latest.PayScale10Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 10 : {0:c}", Latest.PayScale10Amt), 10))
-            If Latest.PayScale11Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 11 : {0:c}", Latest.PayScale11Amt), 11))
-            If Latest.PayScale12Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 12 : {0:c}", Latest.PayScale12Amt), 12))
+            If Latest IsNot Nothing Then
+                If Latest.PayScale01Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 1 : {0:c}", Latest.PayScale01Amt), 1))
+                If Latest.PayScale02Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 2 : {0:c}", Latest.PayScale02Amt), 2))
+                If Latest.PayScale03Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 3 : {0:c}", Latest.PayScale03Amt), 3))
+                If Latest.PayScale04Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 4 : {0:c}", Latest.PayScale04Amt), 4))
+                If Latest.PayScale05Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 5 : {0:c}", Latest.PayScale05Amt), 5))
+                If Latest.PayScale06Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 6 : {0:c}", Latest.PayScale06Amt), 6))
+                If Latest.PayScale07Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 7 : {0:c}", Latest.PayScale07Amt), 7))
+                If Latest.PayScale08Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 8 : {0:c}", Latest.PayScale08Amt), 8))
+                If Latest.PayScale09Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 9 : {0:c}", Latest.PayScale09Amt), 9))
+                If Latest.PayScale10Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 10 : {0:c}", Latest.PayScale10Amt), 10))
+                If Latest.PayScale11Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 11 : {0:c}", Latest.PayScale11Amt), 11))
+                If Latest.PayScale12Amt <> 0 Then MyPayScalePointList.Add(New KeyValuePair(Of String, Double)(String.Format("Point 12 : {0:c}", Latest.PayScale12Amt), 12))
+            End If
 
 
             ' The list must be assigned before SelectedPayScalePoint is set, because the
@@ -740,7 +743,8 @@ Partial Public Class TeacherPayScaleViewModel
             Me.PayScalePointList = MyPayScalePointList
             If Me.PayScalePointList.Count > 0 Then
                 If Me.PayScalePoint > 0 Then
-                    Me.SelectedPayScalePoint = Me.PayScalePointList(Me.PayScalePointList.Count - 1)
+                    Dim MatchIndex As Integer = Me.PayScalePointList.FindIndex(Function(x) x.Value = Me.PayScalePoint)
+                    Me.SelectedPayScalePoint = Me.PayScalePointList(If(MatchIndex >= 0, MatchIndex, Me.PayScalePointList.Count - 1))
                 Else
                     Me.SelectedPayScalePoint = Me.PayScalePointList(0)
                 End If
