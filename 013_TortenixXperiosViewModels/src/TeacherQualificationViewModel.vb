@@ -340,7 +340,7 @@ Partial Public Class TeacherQualificationViewModel
           RaisePropertyChanged("TeacherID")
           ' Changing the teacher also announces TeacherID_TeacherLK, the entry that all the
           ' read-only TeacherID_ fields below read from.
-          RaisePropertyChanged("TeacherID_TeacherIDLK")
+          RaisePropertyChanged("TeacherID_TeacherLK")
         End If
         ItemModel.MarkAsModified()
         If Attached Then
