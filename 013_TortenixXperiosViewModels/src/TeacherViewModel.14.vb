@@ -164,10 +164,11 @@ Partial Public Class TeacherViewModel
                 ' The tab is checked only after a real change of index, so reselecting the
                 ' contract tab does not reload it.
                 If TabDashboardIndex = TabDashboardIndexEnum.tabContract Then
-                    ' Shows a loading state on the contract collection while this block runs.
-                    Using updateWhileScoped As New UnitOfScreenUpdate(Me.TeacherContractViewModelCollection, "Loading...", 1, 2)
+                    ' Shows a loading state on the contract collection while the background load runs.
+                    Dim updateWhileScoped As New UnitOfScreenUpdate(Me.TeacherContractViewModelCollection, "Loading...", 1, 2)
                         Task.Run(
                             Async Function() As Task
+                                Using updateWhileScoped
                                 ' With no contract selected but at least one in the filtered list,
                                 ' the first is selected so there is something to load. An empty
                                 ' list leaves the selection empty and nothing is loaded.
@@ -182,9 +183,9 @@ Partial Public Class TeacherViewModel
                                     ' activity plan collection, not one held on this record.
                                     Await Me.TeacherContractViewModelCollection.CurrentListViewModel.LoadTeachingContract(Me.ActivityPlanViewModelCollection.LKAcademicYearViewModel)
                                 End If
+                                End Using
                             End Function
                         )
-                    End Using
                 End If
             End If
         End Set
