@@ -93,6 +93,14 @@ Partial Public Class TeacherViewModel
                 End If
             Next
 
+            For Each contractAgreementItem As TeacherContractAgreementViewModel In contractViewModel.TeacherContractAgreementViewModelCollection.VmList _
+                                                                 .Where(Function(x) x.ObjectState = ObjectStateEnum.UpdateOnSave OrElse x.ObjectState = ObjectStateEnum.InsertOnSave)
+                If contractAgreementItem.ItemModel IsNot Nothing Then
+                    Dim reply = Await contractAgreementItem.SaveDataAsync()
+                    If Not reply.Success Then Return reply
+                End If
+            Next
+
         Next
 
         ' The qualification collection may not exist yet, and then no qualification changes
