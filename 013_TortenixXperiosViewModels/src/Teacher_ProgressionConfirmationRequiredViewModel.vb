@@ -240,7 +240,7 @@ Public Class Teacher_ProgressionConfirmationRequiredViewModel
     Public ReadOnly Property ActivityID_ToolTip As String
         Get
             'First get the User Define tooltip if any
-            Dim ToolTip As String = UserDefinedToolTip("TuitionApplicant")
+            Dim ToolTip As String = UserDefinedToolTip("ActivityID")
             If ToolTip = "" Then 'No user defined label so get based on development logic
                 ' The fallback key is "ActivityID_ToolTip", with "Enter Activity ID" as its
                 ' default text.
