@@ -1455,7 +1455,8 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
             If value = False Then
                 Me.ZendevioContactID = Nothing
             Else
-                Me.ZendevioContactID = Nothing
+                ' Ticking keeps the stored contact ID; only an empty box stays empty.
+                If Not Me.ZendevioContactID.HasValue Then Me.ZendevioContactID = Nothing
             End If
             RaisePropertyChanged("ZendevioContactID_IsChecked")
             RaisePropertyChanged("ZendevioContactID_Visible")
