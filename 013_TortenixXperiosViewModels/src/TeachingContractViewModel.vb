@@ -1123,12 +1123,14 @@ Partial Public Class TeachingContractViewModel
                             Function(x)
                                 Return x.ID = Me.TeachingContract
                             End Function).FirstOrDefault
-                    Dim LKTeachingContractModel As LKTeachingContractModel = LKTeachingContractViewModel.LKTeachingContractModel
-                    LKTeachingContractViewModelCollection.VMLK.Remove(LKTeachingContractViewModel)
-                    If LKTeachingContractViewModelCollection.VMFilteredLK.Count = 0 Then
-                        Await LKTeachingContractViewModelCollection.SetCurrentLKViewModelAsync(Nothing)
-                    Else
-                        Await LKTeachingContractViewModelCollection.SetSelectedAsync(-1)
+                    If LKTeachingContractViewModel IsNot Nothing Then
+                        Dim LKTeachingContractModel As LKTeachingContractModel = LKTeachingContractViewModel.LKTeachingContractModel
+                        LKTeachingContractViewModelCollection.VMLK.Remove(LKTeachingContractViewModel)
+                        If LKTeachingContractViewModelCollection.VMFilteredLK.Count = 0 Then
+                            Await LKTeachingContractViewModelCollection.SetCurrentLKViewModelAsync(Nothing)
+                        Else
+                            Await LKTeachingContractViewModelCollection.SetSelectedAsync(-1)
+                        End If
                     End If
                 End If
 
@@ -1254,9 +1256,9 @@ Partial Public Class TeachingContractViewModel
         Me.TeachingContractYearAllowanceViewModelCollection = New TeachingContractYearAllowanceViewModelCollection(Me, Me, True)
 
         ' Sorting by AcademicYearNo makes Last pick the highest-numbered year that has already
-        ' started. It relies on the AcademicYear lookup having loaded, and Last throws if no
+        ' started. Without the AcademicYear lookup it stays Nothing, and Last throws if no
         ' year started before now.
-        Me.m_AcademicYear_AcademicYearLK = AvailableAcademicYearLK.OrderBy(Function(x) x.AcademicYearNo).Last(Function(x) x.YearStart < Date.Now)
+        Me.m_AcademicYear_AcademicYearLK = AvailableAcademicYearLK?.OrderBy(Function(x) x.AcademicYearNo).Last(Function(x) x.YearStart < Date.Now)
 
         Dim SR As ServerReplyContext = Await MyBase.InitialiseDataloadAsync()
 
@@ -1362,6 +1364,8 @@ Partial Public Class TeachingContractViewModel
                             With MR
                                 If .Success Then
                                     Me.MediaData = .ReplyObject
+                                Else
+                                    DisplayErrorMessage("View Contract Document", .ErrorContext, True, Nothing)
                                 End If
 
                             End With
@@ -1369,6 +1373,8 @@ Partial Public Class TeachingContractViewModel
                         End Using
 
                     End If
+
+                    If MediaData Is Nothing Then Return New CommandReplyContext(True)
 
                     ' GetFileName drops any folder part of the stored name, so the copy always
                     ' lands in the temp folder. For example, name "Contract A" gives
