@@ -362,8 +362,10 @@ Public Class TeachingGroupViewModel
             Dim LKTeachingGroupViewModel As LKTeachingGroupViewModel = Nothing
             If LKTeachingGroupViewModelCollection IsNot Nothing Then
                 LKTeachingGroupViewModel = LKTeachingGroupViewModelCollection.VMLK.Where(Function(m) m.ID = Me.TeachingGroup).FirstOrDefault
-                Dim mdlLKTeachingGroup As Models.LKTeachingGroupModel = LKTeachingGroupViewModel.LKTeachingGroupModel
-                LKTeachingGroupViewModelCollection.VMLK.Remove(LKTeachingGroupViewModel)
+                If LKTeachingGroupViewModel IsNot Nothing Then
+                    Dim mdlLKTeachingGroup As Models.LKTeachingGroupModel = LKTeachingGroupViewModel.LKTeachingGroupModel
+                    LKTeachingGroupViewModelCollection.VMLK.Remove(LKTeachingGroupViewModel)
+                End If
                 ' After the row is removed, the current item is cleared when the filtered list is
                 ' empty. Otherwise the selection is reset with SetSelectedAsync(-1).
                 If LKTeachingGroupViewModelCollection.VMFilteredLK.Count = 0 Then
