@@ -56,15 +56,15 @@ Public Class TimeSlotApplicantsViewModel
             If TimeSlotGuid IsNot Nothing Then
                 If IsAudition Then
                     If AuditionViewModel IsNot Nothing AndAlso AuditionViewModel.AuditionTimeSlotViewModelCollection IsNot Nothing Then
-                        ' First() throws InvalidOperationException when no slot in the
+                        ' FirstOrDefault() gives Nothing when no slot in the
                         ' filtered list matches TimeSlotGuid.
-                        Dim timeslot = AuditionViewModel.AuditionTimeSlotViewModelCollection.VmFilteredList.Where(Function(x) x.AuditionTimeSlot = TimeSlotGuid).First()
-                        Return ApplicantList.Count > timeslot.AvailableSpaces
+                        Dim timeslot = AuditionViewModel.AuditionTimeSlotViewModelCollection.VmFilteredList.Where(Function(x) x.AuditionTimeSlot = TimeSlotGuid).FirstOrDefault()
+                        Return timeslot IsNot Nothing AndAlso ApplicantList.Count > timeslot.AvailableSpaces
                     End If
                 Else
                     If ExamSessionViewModel IsNot Nothing AndAlso ExamSessionViewModel.ExamSessionTimeSlotViewModelCollection IsNot Nothing Then
-                        Dim timeslot = ExamSessionViewModel.ExamSessionTimeSlotViewModelCollection.VmFilteredList.Where(Function(x) x.ExamSessionTimeSlot = TimeSlotGuid).First()
-                        Return ApplicantList.Count > timeslot.AvailableSpaces
+                        Dim timeslot = ExamSessionViewModel.ExamSessionTimeSlotViewModelCollection.VmFilteredList.Where(Function(x) x.ExamSessionTimeSlot = TimeSlotGuid).FirstOrDefault()
+                        Return timeslot IsNot Nothing AndAlso ApplicantList.Count > timeslot.AvailableSpaces
                     End If
                 End If
             End If
