@@ -44,12 +44,16 @@ Public Class ToolbarRefreshCoordinator
     End Sub
 
     Public Sub RefreshToolbarOnce()
-        CallList.Add(GetRealCaller)
+        SyncLock _lock
+            CallList.Add(GetRealCaller)
+        End SyncLock
         RefreshToolbarInline()
     End Sub
 
     Public Sub RefreshToolbarInline()
-        CallList.Add(GetRealCaller)
+        SyncLock _lock
+            CallList.Add(GetRealCaller)
+        End SyncLock
         ' The refresh runs when this scope ends, unless an outer scope is still open.
         Using BeginScope()
             RequestToolbarRefresh()
@@ -57,7 +61,9 @@ Public Class ToolbarRefreshCoordinator
     End Sub
 
     Public Function BeginScope() As IDisposable
-        CallList.Add(GetRealCaller)
+        SyncLock _lock
+            CallList.Add(GetRealCaller)
+        End SyncLock
         Return New Scope(Me)
     End Function
 
@@ -107,7 +113,9 @@ Public Class ToolbarRefreshCoordinator
                             _refreshAction.Invoke()
                             ' The list is cleared only after a refresh has run, so it holds
                             ' the callers since the last refresh.
-                            CallList.Clear()
+                            SyncLock _lock
+                                CallList.Clear()
+                            End SyncLock
                         End If
                     End Function)
             End SyncLock
