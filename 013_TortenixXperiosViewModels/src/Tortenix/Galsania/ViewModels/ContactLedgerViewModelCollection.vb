@@ -148,6 +148,8 @@ Namespace Global.Tortenix.Xperios.ViewModels
                 invVm = CType(invModelVm, DLInvoiceViewModel)
 
                 Dim childResp = Await invVm.LoadChildInvoiceLinesAsync
+                ' A failed line load is tried again on the next call.
+                If Not childResp.Success Then AllTransactionsForDebtorLoaded = False
                 ' Flag that the assoc transactions have been loaded. (This is to stop the event based recalc)
                 invVm.AssociatedTransactionsLoaded = True
             Next
