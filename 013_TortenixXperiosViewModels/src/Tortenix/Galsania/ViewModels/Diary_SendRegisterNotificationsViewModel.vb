@@ -250,8 +250,8 @@ Namespace Global.Tortenix.Xperios.ViewModels
 
         Public ReadOnly Property ContactID_ToolTip As String
             Get
-                Dim UserDefinedValue As String = UserDefinedToolTip("Owner")
-                If UserDefinedValue = "" Then UserDefinedValue = "Enter Owner"
+                Dim UserDefinedValue As String = UserDefinedToolTip("ContactID")
+                If UserDefinedValue = "" Then UserDefinedValue = "Enter ContactID"
                 Return UserDefinedValue
             End Get
         End Property
@@ -716,10 +716,9 @@ Namespace Global.Tortenix.Xperios.ViewModels
 
             Set(value As DateTime)
                 If ItemModel IsNot Nothing Then
-                    ' The old value is read before the new one is written. This means the setter
-                    ' also needs ItemModel.StartDateTime to already hold a date, or it throws
-                    ' before the assignment happens.
-                    Dim _OldValue As DateTime = ItemModel.StartDateTime.Value
+                    ' The old value is read before the new one is written. An empty
+                    ' ItemModel.StartDateTime is read as Date.MinValue.
+                    Dim _OldValue As DateTime = ItemModel.StartDateTime.GetValueOrDefault()
                     ' Both notifications sit inside the single-line If, so StartDateTime_Formatted
                     ' is refreshed only when the date really changed. Without the second call,
                     ' bound text showing the formatted date would go stale.
