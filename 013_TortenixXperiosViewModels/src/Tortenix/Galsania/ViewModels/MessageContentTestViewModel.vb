@@ -116,6 +116,10 @@ Public Class MessageContentTestViewModel
 
       Dim Tag02 As Integer = HTMLDoc.IndexOf("}", Tag01 + 1)
 
+      If Tag02 < 0 Then
+        Exit Do
+      End If
+
       HTMLDoc = HTMLDoc.Substring(0, Tag01 + 6) & "http://www.vendor.example/" & HTMLDoc.Substring(Tag02 + 1)
     Loop
 
