@@ -174,8 +174,8 @@ Namespace Global.Tortenix.Xperios.ViewModels
             If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Insert Then
               ' In insert mode the field shows only once it holds a value. In any other view mode
               ' VisibleOnInsert always shows it.
-              Select Case Me.MatchingResources
-                Case Nothing
+              Select Case Me.MatchingResources.HasValue
+                Case False
                   Return False
                 Case Else
                   Return True
