@@ -39,6 +39,7 @@ Namespace Global.Tortenix.Xperios.ViewModels
                             ' equals the current LeaveReason.
                             If (m_LeaveReason_LeaveReasonLK.ID <> LeaveReason) Then
                                 'Function was already searched but value no longer matches, continue search
+                                m_LeaveReason_LeaveReasonLK = Nothing
                             Else
                                 'Function was already searched and value exists, short circuit and return existing
                                 Return m_LeaveReason_LeaveReasonLK
@@ -175,6 +176,7 @@ Namespace Global.Tortenix.Xperios.ViewModels
                             ' equals LedgerCode.
                             If (m_LedgerCode_LedgerCodeLK.ID <> LedgerCode) Then
                                 'Function was already searched but value no longer matches, continue search
+                                m_LedgerCode_LedgerCodeLK = Nothing
                             Else
                                 'Function was already searched and value exists, short circuit and return existing
                                 Return m_LedgerCode_LedgerCodeLK
