@@ -783,6 +783,7 @@ Public Class TortenixFormViewModel
                 ' The number is taken before AddTortenixFormItem runs. Once the new item is
                 ' added and the list refreshed, it could itself be read as the last item.
                 Dim NewSequenceNo As Integer = GetNewSequenceNo()
+                If NewSequenceNo = 0 Then Return New CommandReplyContext(False)
                 Dim NewTortenixFormItem As TortenixFormItemViewModel = AddTortenixFormItem()
                 ' CByte throws an OverflowException above 255. GetNewSequenceNo keeps its
                 ' result at 255 or below.
@@ -1061,6 +1062,7 @@ Public Class TortenixFormViewModel
 
             If LKTortenixFormViewModelCollection IsNot Nothing Then
                 tLKTortenixFormViewModel = LKTortenixFormViewModelCollection.VMLK.Where(Function(x) x.ID = TortenixForm).FirstOrDefault
+                If tLKTortenixFormViewModel IsNot Nothing Then
                 Dim tLKTortenixFormModel As LKTortenixFormModel = tLKTortenixFormViewModel.LKTortenixFormModel
                 LKTortenixFormViewModelCollection.VMLK.Remove(tLKTortenixFormViewModel)
                 ' The current lookup is cleared only when the filtered list ends up empty.
@@ -1068,6 +1070,7 @@ Public Class TortenixFormViewModel
                     Await LKTortenixFormViewModelCollection.SetCurrentLKViewModelAsync(Nothing)
                 Else
                     Await LKTortenixFormViewModelCollection.SetSelectedAsync(-1)
+                End If
                 End If
 
             End If
