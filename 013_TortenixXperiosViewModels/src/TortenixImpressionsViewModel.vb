@@ -155,11 +155,14 @@ Public Class TortenixImpressionsViewModel
 
         Dim Filename As String
         ' The temp name is given an .html extension so the shell opens it with the HTML handler.
-        Filename = IO.Path.GetTempFileName.Replace(".tmp", ".html")
-        If Me.HTMLBody Is Nothing Then
+        Dim TempName As String = IO.Path.GetTempFileName
+        Filename = TempName.Replace(".tmp", ".html")
+        IO.File.Delete(TempName)
+        ' While editing the HTML is built fresh and not cached, as further edits may follow.
+        If Me.HTMLBody Is Nothing AndAlso Me.DisplayOption <> TortenixImpressions.DisplayOptionEnum.HTMLEdit Then
             Me.CreateHTML()
         End If
-        IO.File.WriteAllText(Filename, Me.HTMLBody)
+        IO.File.WriteAllText(Filename, If(Me.DisplayOption = TortenixImpressions.DisplayOptionEnum.HTMLEdit, Me.ImpressionViewModel.CreateHTML(), Me.HTMLBody))
 
         ' UseShellExecute must be True on .NET 8 to open a document with its associated
         ' application rather than run it as an executable.
