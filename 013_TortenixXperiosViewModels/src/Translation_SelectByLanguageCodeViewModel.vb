@@ -300,8 +300,11 @@ Public Class Translation_SelectByLanguageCodeViewModel
                 OldGuid = Nothing
                 Me.ConfirmedZendevioID = OldGuid
             Else
-                OldGuid = Nothing
-                Me.ConfirmedZendevioID = OldGuid
+                ' Ticking keeps the confirmed ID; only an empty box stays empty.
+                If Not Me.ConfirmedZendevioID.HasValue Then
+                    OldGuid = Nothing
+                    Me.ConfirmedZendevioID = OldGuid
+                End If
             End If
 
             RaisePropertyChanged("ConfirmedZendevioID_IsChecked")
