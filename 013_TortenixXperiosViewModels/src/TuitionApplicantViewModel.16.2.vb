@@ -26,6 +26,7 @@ Partial Public Class TuitionApplicantViewModel
                     If m_Bursary1_BursaryLK IsNot Nothing AndAlso
                         (m_Bursary1_BursaryLK.ID = Bursary1) Then
                     Else
+                        m_Bursary1_BursaryLK = Nothing
                         ' The parent collection's shared lookup list takes priority. The
                         ' instance's own BursaryLK list is searched only when there is no parent
                         ' collection.
@@ -47,8 +48,7 @@ Partial Public Class TuitionApplicantViewModel
                             Next
                         End If
                     End If
-                    ' When the search finds no match, the field keeps whatever it held before,
-                    ' which may be Nothing.
+                    ' When the search finds no match, the field is left as Nothing.
                     Return m_Bursary1_BursaryLK
                 End If
             Else
