@@ -532,7 +532,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property VenueContactID_CreatedDate As Date
         Get
             If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
-            Return VenueContactID_ContactLK?.CreatedDate
+            Return If(VenueContactID_ContactLK?.CreatedDate, Date.MinValue)
         End Get
     End Property
 
@@ -661,7 +661,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property VenueContactID_ContactCategory As Integer
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return VenueContactID_ContactLK?.ContactCategory
+            Return If(VenueContactID_ContactLK?.ContactCategory, 0)
         End Get
     End Property
 
