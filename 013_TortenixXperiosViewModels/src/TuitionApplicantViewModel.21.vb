@@ -43,10 +43,11 @@ Public Class TuitionApplicantViewModel
             ' override also applies when no record is linked.
             If UserGetFormattedValue("HireID_ApplicationDateTime", result) Then Return result
 
-            ' Unlike the nullable date fields, there is no empty check before formatting. With no
-            ' hire record, the MinValue default is formatted and shown as text instead of an empty
-            ' string. The pattern gives a two-digit day, the abbreviated month name and a
-            ' two-digit year. Month names follow CurrentUICulture, not CurrentCulture.
+            ' Like the nullable date fields, an empty value gives an empty string. With no hire
+            ' record, the MinValue default is treated as empty. The pattern gives a two-digit day,
+            ' the abbreviated month name and a two-digit year. Month names follow CurrentUICulture,
+            ' not CurrentCulture.
+            If HireID_ApplicationDateTime = DateTime.MinValue Then Return result
             result = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", HireID_ApplicationDateTime)
             Return result
         End Get
