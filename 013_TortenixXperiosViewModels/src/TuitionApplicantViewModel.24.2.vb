@@ -76,6 +76,7 @@ Partial Public Class TuitionApplicantViewModel
                 ' The cached item is reused while its ID still equals Gender; any change to Gender
                 ' triggers a fresh scan on the next read.
                 If m_Gender_GenderLK Is Nothing OrElse m_Gender_GenderLK.ID <> Gender Then
+                    m_Gender_GenderLK = Nothing
                     If ParentCollection IsNot Nothing Then
                         ' The scan stops at the first item whose ID matches, so with duplicate IDs
                         ' the earliest one in the list wins.
