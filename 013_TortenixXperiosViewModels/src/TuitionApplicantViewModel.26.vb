@@ -426,7 +426,7 @@ Partial Public Class TuitionApplicantViewModel
             Else
                 ' This reads the lookup the same way as the Guid? fields, but the property is a
                 ' plain Guid, so callers have no Nothing state to test.
-                Return ProspectusItem_ProspectusItemLK?.VATCode
+                Return If(ProspectusItem_ProspectusItemLK?.VATCode, Guid.Empty)
             End If
         End Get
     End Property
