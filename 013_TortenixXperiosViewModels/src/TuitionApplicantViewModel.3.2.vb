@@ -600,11 +600,10 @@ Partial Public Class TuitionApplicantViewModel
                 Return _
                     Guid.Parse("00000000-0000-0000-0000-000000000000")
             ElseIf (ItemModel IsNot Nothing) Then
-                ' Requires ItemModel.ServiceType to hold a value. Reading .Value of an empty
-                ' Guid? throws InvalidOperationException, so a record without a service type
-                ' cannot be read through this property.
+                ' A record without a service type reads as the default Guid rather than
+                ' throwing.
                 Return _
-                    ItemModel.ServiceType.Value
+                    ItemModel.ServiceType.GetValueOrDefault()
             ElseIf (LKTuitionApplicantViewModel IsNot Nothing) Then
                 Return _
                     LKTuitionApplicantViewModel.GetValue(Of Guid)("ServiceType")
@@ -616,9 +615,9 @@ Partial Public Class TuitionApplicantViewModel
         End Get
         Set(value As Guid)
             If ItemModel IsNot Nothing Then
-                ' The same requirement applies before an assignment. The old value is read
-                ' with .Value, so the setter throws if the model field is still empty.
-                Dim oldValue As Guid = ItemModel.ServiceType.Value
+                ' The old value is read with its default, so an empty model field is reported
+                ' as the default Guid.
+                Dim oldValue As Guid = ItemModel.ServiceType.GetValueOrDefault()
                 ' The incoming value is a non-nullable Guid widened to Guid?, so this setter
                 ' can replace the service type but never clear it.
                 If ChangePropertyValue(Of Guid?)(ItemModel.ServiceType, value, "ServiceType") Then
