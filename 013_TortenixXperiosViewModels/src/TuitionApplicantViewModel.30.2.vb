@@ -39,6 +39,7 @@ Partial Public Class TuitionApplicantViewModel
             ' different ID. Every detail property calls this getter, so the cache stops
             ' repeated binding reads from rescanning the list.
             If m_ProspectusItem_ProspectusItemLK Is Nothing OrElse m_ProspectusItem_ProspectusItemLK.ID <> ProspectusItem Then
+                m_ProspectusItem_ProspectusItemLK = Nothing
                 If ParentCollection IsNot Nothing Then
 
                     ' Linear search that stops at the first matching ID. If the list holds
