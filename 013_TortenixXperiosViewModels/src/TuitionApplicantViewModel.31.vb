@@ -101,7 +101,7 @@ Public Partial Class TuitionApplicantViewModel
         Get
             ' The design-time value of 1 gives the designer a sample number to display.
             If IsDesignMode Then Return 1
-            Return ServiceType_ServiceTypeLK?.OfferNotificationFrequency
+            Return (ServiceType_ServiceTypeLK?.OfferNotificationFrequency).GetValueOrDefault()
         End Get
     End Property
 
@@ -157,7 +157,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_DaysInvitesOpen As Byte
         Get
             If IsDesignMode Then Return 1
-            Return ServiceType_ServiceTypeLK?.DaysInvitesOpen
+            Return (ServiceType_ServiceTypeLK?.DaysInvitesOpen).GetValueOrDefault()
         End Get
     End Property
 
@@ -273,7 +273,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_InviteNotificationFrequency As Byte
         Get
             If IsDesignMode Then Return 1
-            Return ServiceType_ServiceTypeLK?.InviteNotificationFrequency
+            Return (ServiceType_ServiceTypeLK?.InviteNotificationFrequency).GetValueOrDefault()
         End Get
     End Property
 
@@ -448,7 +448,7 @@ Public Partial Class TuitionApplicantViewModel
         Get
             ' In design mode the value is 0, which the formatted property shows as "Individual".
             If IsDesignMode Then Return 0
-            Return ServiceType_ServiceTypeLK?.BookingType
+            Return (ServiceType_ServiceTypeLK?.BookingType).GetValueOrDefault()
         End Get
     End Property
     Public ReadOnly Property ServiceType_BookingType_Formatted As String
@@ -504,7 +504,7 @@ Public Partial Class TuitionApplicantViewModel
 
                             ' normal view mode - hide the field when it has no value
                         Case TortenixCoreEnums.ViewModeEnum.Normal
-                            If ServiceType_BookingType = 0 Then Return False Else Return True
+                            If ServiceType_ServiceTypeLK Is Nothing Then Return False Else Return True
 
                             ' all other cases return true unless hidden elsewhere
                         Case Else
@@ -844,7 +844,7 @@ Public Partial Class TuitionApplicantViewModel
             ' The design-time value is False, which is still displayed, because this field has no
             ' empty-value rule.
             If IsDesignMode Then Return False
-            Return ServiceType_ServiceTypeLK?.ShowInCatalog
+            Return (ServiceType_ServiceTypeLK?.ShowInCatalog).GetValueOrDefault()
         End Get
     End Property
 
@@ -959,7 +959,7 @@ Public Partial Class TuitionApplicantViewModel
         Get
             ' The design-time value is False; as with ShowInCatalog it does not hide the field.
             If IsDesignMode Then Return False
-            Return ServiceType_ServiceTypeLK?.RequestAdditionalContactsIfAdult
+            Return (ServiceType_ServiceTypeLK?.RequestAdditionalContactsIfAdult).GetValueOrDefault()
         End Get
     End Property
 
@@ -1180,7 +1180,7 @@ Public Partial Class TuitionApplicantViewModel
         Get
             ' In design mode the value is 1, which formats as "1" and is visible in Normal view.
             If IsDesignMode Then Return 1
-            Return ServiceType_ServiceTypeLK?.MultiActivityDiscountValue
+            Return (ServiceType_ServiceTypeLK?.MultiActivityDiscountValue).GetValueOrDefault()
         End Get
     End Property
     Public ReadOnly Property ServiceType_MultiActivityDiscountValue_Formatted As String
