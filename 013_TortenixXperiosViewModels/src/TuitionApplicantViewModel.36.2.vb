@@ -63,10 +63,11 @@ Partial Public Class TuitionApplicantViewModel
 
                 ' Items inside a collection use the collection's shared lookup list. Standalone
                 ' items use their own list.
+                m_ServiceType_ServiceTypeLK = Nothing
                 If Me.ParentCollection IsNot Nothing Then
                     For Each poItem In ParentCollection.ServiceTypeLK
                         ' The first entry with a matching ID wins. When no entry matches, the
-                        ' cached field is left as it was.
+                        ' cached field stays Nothing.
                         If poItem.ID = ServiceType Then
                             m_ServiceType_ServiceTypeLK = poItem
                             Exit For
