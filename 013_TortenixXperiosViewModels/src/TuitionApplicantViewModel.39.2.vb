@@ -47,6 +47,7 @@ Partial Public Class TuitionApplicantViewModel
                 Else
                     'If not present or not matching then try to get the linking object
                     If m_TeacherID_TeacherLK Is Nothing OrElse m_TeacherID_TeacherLK.ID <> TeacherID Then
+                        m_TeacherID_TeacherLK = Nothing
 
                         ' A collection's shared TeacherLK list takes precedence over this object's
                         ' own list. The object's own list is used only when it stands alone.
