@@ -111,10 +111,10 @@ Partial Public Class TuitionApplicantViewModel
                     ' mode and has an amount to format.
                     Return 1
                 Else
-                    ' When no lesson is linked, the null-conditional yields Nothing. VB converts
-                    ' that to 0 for this non-nullable Decimal, so a missing lesson and a zero
+                    ' When no lesson is linked, the null-conditional yields Nothing. If replaces
+                    ' that with 0 for this non-nullable Decimal, so a missing lesson and a zero
                     ' discount read the same.
-                    Return Me.ProgressedFrom_TuitionApplicantLK?.Discount
+                    Return If(Me.ProgressedFrom_TuitionApplicantLK?.Discount, 0D)
                 End If
             End Get
         End Property
