@@ -446,7 +446,7 @@ Partial Public Class TuitionApplicantViewModel
             Else
                 ' The result is a plain Boolean, so this property has no absent state for a
                 ' visibility check to test.
-                Return CBool(Me.TransferedFrom_TuitionApplicantLK?.HireRequired)
+                Return CBool(If(Me.TransferedFrom_TuitionApplicantLK?.HireRequired, False))
             End If
         End Get
     End Property
@@ -469,7 +469,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case CheckVisibilityEnum.AlwaysShow
                     Return True
                 Case CheckVisibilityEnum.DependOnViewMode
-                    Dim res = ViewMode
+                    Dim res As ViewModeEnum = ViewMode
                     ' Under DependOnViewMode this field is shown in every view mode. Its value is
                     ' not checked, unlike the fields that can be empty.
                     Return True
@@ -586,7 +586,7 @@ Partial Public Class TuitionApplicantViewModel
             Else
                 ' The result is a non-nullable Guid. Unlike the Guid? properties, this one cannot
                 ' report an absent activity.
-                Return CType(Me.TransferedFrom_TuitionApplicantLK?.Activity, Guid)
+                Return CType(If(Me.TransferedFrom_TuitionApplicantLK?.Activity, Guid.Empty), Guid)
             End If
         End Get
     End Property
@@ -609,7 +609,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case CheckVisibilityEnum.AlwaysShow
                     Return True
                 Case CheckVisibilityEnum.DependOnViewMode
-                    Dim res = ViewMode
+                    Dim res As ViewModeEnum = ViewMode
                     ' The activity is shown in every view mode under DependOnViewMode. Because it
                     ' is never absent, there is no empty case to hide.
                     Return True
