@@ -415,7 +415,7 @@ Public Partial Class TuitionApplicantViewModel
 
     Public Overrides ReadOnly Property ProgressedTo As Guid?
         Get
-            Return LKTuitionApplicantViewModel.ProgressedTo
+            Return LKTuitionApplicantViewModel?.ProgressedTo
         End Get
     End Property
     Public Overrides Async Function OKToSaveAsync() As Task(Of ServerReplyContext)
