@@ -157,7 +157,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property TransferedFrom_ServiceTypeCategory As Byte
         Get
             If Bootstrapper.IsDesignMode = True Then Return 1
-            Return TransferedFrom_TuitionApplicantLK?.ServiceTypeCategory
+            Return (TransferedFrom_TuitionApplicantLK?.ServiceTypeCategory).GetValueOrDefault()
         End Get
     End Property
 
