@@ -59,6 +59,7 @@ Partial Public Class TuitionApplicantViewModel
                     ' the parent's list, or this row's VATCodeLK when there is no parent, is
                     ' scanned for the first matching ID.
                     If m_VATCode_VATCodeLK Is Nothing OrElse m_VATCode_VATCodeLK.ID <> VATCode Then
+                        m_VATCode_VATCodeLK = Nothing
                         If ParentCollection IsNot Nothing Then
                             For Each lookupItem As LKVATCodeViewModel In ParentCollection.VATCodeLK
                                 If lookupItem.ID = VATCode Then
