@@ -62,11 +62,11 @@ Partial Public Class TuitionApplicantViewModel
                     Return sr
                 End If
             End If
-            ' Pick the first term whose ToDate is after StartDate. It gets the term's
+            ' Pick the first term whose ToDate is on or after StartDate. It gets the term's
             ' DefaultSessions and starts on StartDate. For example, a start after term 1 ends but
             ' before term 2 ends leaves term 1 cleared and sets newTerm to 2.
             If Me.ActivityPlanYearViewModel.LKAcademicYearTerm1ViewModel IsNot Nothing Then
-                If Me.StartDate < Me.ActivityPlanYearViewModel.LKAcademicYearTerm1ViewModel.ToDate Then
+                If Me.StartDate <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm1ViewModel.ToDate Then
                     newTerm = 1
                     Me.ActivityPlanYearViewModel.Term1Sessions = Me.ActivityPlanYearViewModel.LKAcademicYearTerm1ViewModel.DefaultSessions
                     Me.ActivityPlanYearViewModel.Term1StartDate = Me.StartDate
@@ -75,7 +75,7 @@ Partial Public Class TuitionApplicantViewModel
                 End If
             End If
             If Me.ActivityPlanYearViewModel.LKAcademicYearTerm2ViewModel IsNot Nothing Then
-                If Me.StartDate < Me.ActivityPlanYearViewModel.LKAcademicYearTerm2ViewModel.ToDate Then
+                If Me.StartDate <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm2ViewModel.ToDate Then
                     newTerm = 2
                     Me.ActivityPlanYearViewModel.Term2Sessions = Me.ActivityPlanYearViewModel.LKAcademicYearTerm2ViewModel.DefaultSessions
                     Me.ActivityPlanYearViewModel.Term2StartDate = Me.StartDate
@@ -83,7 +83,7 @@ Partial Public Class TuitionApplicantViewModel
                 End If
             End If
             If Me.ActivityPlanYearViewModel.LKAcademicYearTerm3ViewModel IsNot Nothing Then
-                If Me.StartDate < Me.ActivityPlanYearViewModel.LKAcademicYearTerm3ViewModel.ToDate Then
+                If Me.StartDate <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm3ViewModel.ToDate Then
                     newTerm = 3
                     Me.ActivityPlanYearViewModel.Term3Sessions = Me.ActivityPlanYearViewModel.LKAcademicYearTerm3ViewModel.DefaultSessions
                     Me.ActivityPlanYearViewModel.Term3StartDate = Me.StartDate
@@ -91,7 +91,7 @@ Partial Public Class TuitionApplicantViewModel
                 End If
             End If
             If Me.ActivityPlanYearViewModel.LKAcademicYearTerm4ViewModel IsNot Nothing Then
-                If Me.StartDate < Me.ActivityPlanYearViewModel.LKAcademicYearTerm4ViewModel.ToDate Then
+                If Me.StartDate <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm4ViewModel.ToDate Then
                     newTerm = 4
                     Me.ActivityPlanYearViewModel.Term4Sessions = Me.ActivityPlanYearViewModel.LKAcademicYearTerm4ViewModel.DefaultSessions
                     Me.ActivityPlanYearViewModel.Term4StartDate = Me.StartDate
@@ -99,7 +99,7 @@ Partial Public Class TuitionApplicantViewModel
                 End If
             End If
             If Me.ActivityPlanYearViewModel.LKAcademicYearTerm5ViewModel IsNot Nothing Then
-                If Me.StartDate < Me.ActivityPlanYearViewModel.LKAcademicYearTerm5ViewModel.ToDate Then
+                If Me.StartDate <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm5ViewModel.ToDate Then
                     newTerm = 5
                     Me.ActivityPlanYearViewModel.Term5Sessions = Me.ActivityPlanYearViewModel.LKAcademicYearTerm5ViewModel.DefaultSessions
                     Me.ActivityPlanYearViewModel.Term5StartDate = Me.StartDate
@@ -116,8 +116,9 @@ Partial Public Class TuitionApplicantViewModel
                 GoTo line118
 
             End If
-            ' Reached only when no term from 1 to 5 matched and term 6 is Nothing. The lookup
-            ' reply is returned without diarising.
+            ' Reached only when no term from 1 to 5 matched and term 6 is Nothing. The reply is
+            ' marked as an error and returned without diarising.
+            sr.SetError("Reschedule", "Invalid Start Date", "")
             Return sr
 
 ' Every matched term jumps here, skipping the Else branch, and continues at the shared diarising
