@@ -153,7 +153,7 @@ Partial Public Class TuitionApplicantViewModel
 
     Public Async Function EnsureTeacherDiaryIsLoaded(activityPlanYearID As Guid) As Task(Of ServerReplyContext)
 
-        If Me.IsTeacherDiaryLoaded Then Return New ServerReplyContext
+        If Me.IsTeacherDiaryLoaded OrElse Me.ParentCollection.DiaryViewModelCollection Is Nothing Then Return New ServerReplyContext
 
         Dim diaryReply = Await Me.ParentCollection.DiaryViewModelCollection.GetDiaryByActivityPlanYearLookupAsync(activityPlanYearID)
         If Not diaryReply.Success Then
