@@ -38,6 +38,7 @@ Partial Public Class TuitionApplicantViewModel
 
             'if not yet fetched, or the current view value is different - refetch
             If m_Remission_RemissionLK Is Nothing OrElse m_Remission_RemissionLK.ID <> Remission Then
+                m_Remission_RemissionLK = Nothing
                 ' The first record whose ID matches wins, and any later record with the same
                 ' ID is never reached.
                 If ParentCollection IsNot Nothing Then
