@@ -36,7 +36,7 @@ Partial Public Class TuitionApplicantViewModel
                     format = ""
                 Else
                     With Me.TransferedFrom_MultiDiscountType
-                        format = ""
+                        format = .ToString()
                     End With
                 End If
             End If
