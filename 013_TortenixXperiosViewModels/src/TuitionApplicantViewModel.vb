@@ -262,6 +262,7 @@ Partial Public Class TuitionApplicantViewModel
                     RaisePropertyChanged("ActivityPlan")
                     RaisePropertyChanged("ActivityPlan_Visible")
                     RaisePropertyChanged("ActivityPlan_ActivityPlanLK")
+                    RaisePropertyChanged("ActivityPlan_IsChecked")
                 End If
                 ItemModel.MarkAsModified()
                 If Attached Then
