@@ -244,8 +244,8 @@ Public Class TuitionApplicant_GetActiveTermsViewModel
 
     Public ReadOnly Property EarliestDate_ToolTip As String
         Get
-            Dim ToolTipString As String = UserDefinedToolTip("StartDate")
-            If ToolTipString = "" Then ToolTipString = "Enter StartDate"
+            Dim ToolTipString As String = UserDefinedToolTip("EarliestDate")
+            If ToolTipString = "" Then ToolTipString = "Enter EarliestDate"
             Return ToolTipString
         End Get
     End Property
