@@ -92,7 +92,8 @@ Public Class TuitionApplicant_SelectByDebtorAcademicYearViewModel
             If Not value Then
                 AcademicYear = Nothing
             Else
-                AcademicYear = Nothing
+                ' Ticking keeps the chosen academic year; only an empty box stays empty.
+                If Not AcademicYear.HasValue Then AcademicYear = Nothing
             End If
 
             RaisePropertyChanged("AcademicYear_IsChecked")
