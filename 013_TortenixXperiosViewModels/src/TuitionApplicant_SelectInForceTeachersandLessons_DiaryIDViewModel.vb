@@ -383,15 +383,15 @@ Inherits ListItemBaseViewModel
                 Return Nothing
             Else
                 'Return the property value
-                Return ItemModel.Startdatetime.Value
+                Return ItemModel.Startdatetime.GetValueOrDefault()
             End If
         End Get
         Set(ByVal Rhs As Global.System.DateTime)
             If Not ItemModel Is Nothing Then
                 'Store the current value in the property
-                Dim OldValue As Global.System.DateTime = ItemModel.Startdatetime.Value
+                Dim OldValue As Global.System.DateTime = ItemModel.Startdatetime.GetValueOrDefault()
                 ' The model field is passed as is, while the value read above comes from its
-                ' Value.
+                ' value, MinValue when it has none.
                 If ChangePropertyValue(ItemModel.Startdatetime, Rhs, "Startdatetime") Then
                     RaisePropertyChanged("Startdatetime")
                     ' Startdatetime_Formatted is derived from this value, so bound displays of it
@@ -630,9 +630,9 @@ Inherits ListItemBaseViewModel
     ''' <remarks></remarks>
     Public ReadOnly Property TuitionApplicant_ToolTip() As String
             Get
-            Dim Template As String = UserDefinedToolTip("Owner")
+            Dim Template As String = UserDefinedToolTip("TuitionApplicant")
             If Template = "" Then
-                Template = "Enter Owner"
+                Template = "Enter TuitionApplicant"
             End If
                 Return Template
             End Get
