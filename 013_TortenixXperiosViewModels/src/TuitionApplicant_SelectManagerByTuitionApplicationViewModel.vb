@@ -192,7 +192,8 @@ Public Class TuitionApplicant_SelectManagerByTuitionApplicationViewModel
       If value = False Then
         CentreManager = Nothing
       Else
-        CentreManager = Nothing
+        ' Ticking keeps the chosen centre manager; only an empty box stays empty.
+        If Not CentreManager.HasValue Then CentreManager = Nothing
       End If
       RaisePropertyChanged("CentreManager_IsChecked")
       RaisePropertyChanged("CentreManager_Visible")
@@ -287,7 +288,8 @@ Public Class TuitionApplicant_SelectManagerByTuitionApplicationViewModel
       If value = False Then
         FacultyManager = Nothing
       Else
-        FacultyManager = Nothing
+        ' Ticking keeps the chosen faculty manager; only an empty box stays empty.
+        If Not FacultyManager.HasValue Then FacultyManager = Nothing
       End If
       RaisePropertyChanged("FacultyManager_IsChecked")
       RaisePropertyChanged("FacultyManager_Visible")
@@ -377,7 +379,8 @@ Public Class TuitionApplicant_SelectManagerByTuitionApplicationViewModel
       If value = False Then
         LineManager = Nothing
       Else
-        LineManager = Nothing
+        ' Ticking keeps the chosen line manager; only an empty box stays empty.
+        If Not LineManager.HasValue Then LineManager = Nothing
       End If
       RaisePropertyChanged("LineManager_IsChecked")
       RaisePropertyChanged("LineManager_Visible")
@@ -468,7 +471,8 @@ Public Class TuitionApplicant_SelectManagerByTuitionApplicationViewModel
       If value = False Then
         SchoolManager = Nothing
       Else
-        SchoolManager = Nothing
+        ' Ticking keeps the chosen school manager; only an empty box stays empty.
+        If Not SchoolManager.HasValue Then SchoolManager = Nothing
       End If
       RaisePropertyChanged("SchoolManager_IsChecked")
       RaisePropertyChanged("SchoolManager_Visible")
