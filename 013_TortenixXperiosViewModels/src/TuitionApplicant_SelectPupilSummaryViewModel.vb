@@ -1396,7 +1396,8 @@ Public Class TuitionApplicant_SelectPupilSummaryViewModel
             If value = False Then
                 HireID = Nothing
             Else
-                HireID = Nothing
+                ' Ticking keeps the chosen hire; only an empty box stays empty.
+                If Not HireID.HasValue Then HireID = Nothing
             End If
 
             RaisePropertyChanged(NameOf(HireID_IsChecked))
@@ -1750,7 +1751,8 @@ Public Class TuitionApplicant_SelectPupilSummaryViewModel
             If value = False Then
                 PupilID = Nothing
             Else
-                PupilID = Nothing
+                ' Ticking keeps the chosen pupil; only an empty box stays empty.
+                If Not PupilID.HasValue Then PupilID = Nothing
             End If
 
             RaisePropertyChanged(NameOf(PupilID_IsChecked))
