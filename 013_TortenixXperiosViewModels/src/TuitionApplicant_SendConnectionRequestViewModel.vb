@@ -648,8 +648,8 @@ Public Class TuitionApplicant_SendConnectionRequestViewModel
 
     Public ReadOnly Property SchoolName_ToolTip As String
         Get
-            Dim strTemp As String = UserDefinedToolTip("ContactName")
-            If strTemp = "" Then strTemp = "Enter ContactName"
+            Dim strTemp As String = UserDefinedToolTip("SchoolName")
+            If strTemp = "" Then strTemp = "Enter SchoolName"
             Return strTemp
         End Get
     End Property
