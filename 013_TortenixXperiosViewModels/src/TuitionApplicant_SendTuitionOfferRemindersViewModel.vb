@@ -1459,7 +1459,8 @@ Public Class TuitionApplicant_SendTuitionOfferRemindersViewModel
             If value = False Then
                 PupilID = Nothing
             Else
-                PupilID = Nothing
+                ' Ticking keeps the chosen pupil; only an empty box stays empty.
+                If Not PupilID.HasValue Then PupilID = Nothing
             End If
 
             RaisePropertyChanged("PupilID_IsChecked")
