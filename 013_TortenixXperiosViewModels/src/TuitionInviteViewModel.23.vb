@@ -196,7 +196,7 @@ Partial Public Class TuitionInviteViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return TuitionApplicant_TuitionApplicantLK?.ServiceTypeCategory
+                Return If(TuitionApplicant_TuitionApplicantLK?.ServiceTypeCategory, CByte(0))
             End If
         End Get
     End Property
