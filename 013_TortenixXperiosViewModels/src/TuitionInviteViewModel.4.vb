@@ -86,7 +86,7 @@ Partial Public Class TuitionInviteViewModel
                 ' Checking the box selects the first available subsidy as the default. With
                 ' none available the message is shown and TuitionSubsidy stays Nothing. The
                 ' IsChecked notification below then makes the box read back as unchecked.
-                If Me.AvailableSubsidyLK.Count = 0 Then
+                If Me.AvailableSubsidyLK Is Nothing OrElse Me.AvailableSubsidyLK.Count = 0 Then
                     BaseViewModel.DisplayMessage("Select " & Me.TuitionSubsidy_Label, "No 'Subsidys' found. Please close this form and define at least one 'Subsidy' in order to select this option")
                 Else
                     Me.TuitionSubsidy_SubsidyLK = Me.AvailableSubsidyLK(0)
