@@ -677,7 +677,7 @@ Partial Public Class TuitionInviteViewModel
                     ' HireActivityRate_Visible depends on HireActivityRate.HasValue in view
                     ' mode, so it is re-raised whenever the key changes.
                     RaisePropertyChanged("HireActivityRate_Visible")
-                    RaisePropertyChanged("HireActivityRate_HireActivityRateLK")
+                    RaisePropertyChanged("HireActivityRate_ActivityRateLK")
                 End If
                 Me.ItemModel.MarkAsModified()
                 If Attached Then
@@ -1027,7 +1027,7 @@ Partial Public Class TuitionInviteViewModel
         Get
             Dim lTempStr As String = ""
             If UserGetLabelDsc("HireDiscountDsc", lTempStr) = False Then
-                lTempStr = XperiosLanguage.GetLanguageString("HireDiscountDsc", "Hire Discount")
+                lTempStr = XperiosLanguage.GetLanguageString("HireDiscountDsc", "Hire Discount Description")
             End If
             Return lTempStr
         End Get
