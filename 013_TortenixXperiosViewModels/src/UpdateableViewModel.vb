@@ -231,6 +231,7 @@ Public MustInherit Class UpdateableViewModel
         Get
             ' A panel set directly on this view model wins over the root's panel.
             If Me._displayPanelViewModel IsNot Nothing Then Return Me._displayPanelViewModel
+            If Me Is Me.RootViewModel Then Return Nothing
             Return RootViewModel?.DisplayPanelViewModel
         End Get
     End Property
@@ -656,13 +657,13 @@ Public MustInherit Class UpdateableViewModel
                 ' Both branches refresh the toolbar. Clearing Modified refreshes it inline
                 ' through the Modified setter. Otherwise a refresh is requested inside the
                 ' scope.
-                Using Me.ToolbarCoordinator.BeginScope
+                Using Me.ToolbarCoordinator?.BeginScope
                     ViewModeChanged()
 
                     ' Switching mode drops the modified flag without asking the user. Call
                     ' UpdateRequiredAsync or ConfirmUndo first if changes must be kept.
                     If Me.Modified = False Then
-                        Me.ToolbarCoordinator.RequestToolbarRefresh()
+                        Me.ToolbarCoordinator?.RequestToolbarRefresh()
                     Else
                         Me.Modified = False
                     End If
@@ -758,7 +759,7 @@ Public MustInherit Class UpdateableViewModel
         Me.HideToolBarSeparators()
 
         ' Records the coordinator's call list as it stood after this refresh.
-        _previousCallList = ToolbarCoordinator.CallList
+        If ToolbarCoordinator IsNot Nothing Then _previousCallList = ToolbarCoordinator.CallList
 
     End Sub
 
