@@ -779,7 +779,7 @@ Partial Public Class UserAccountViewModel
                 RaisePropertyChanged(NameOf(UserID))
                 ' The name is a string literal, so renaming the UserID_UserLK member will not
                 ' update this notification.
-                RaisePropertyChanged("UserID_UserIDLK")
+                RaisePropertyChanged("UserID_UserLK")
             End If
 
             ItemModel.MarkAsModified()
@@ -1559,6 +1559,7 @@ Partial Public Class UserAccountViewModel
                 ' If the account type changes, we need to change which email controls are visible
                 RaisePropertyChanged(NameOf(ReadEmail_Visible))
                 RaisePropertyChanged(NameOf(SendEmail_Visible))
+                RaisePropertyChanged(NameOf(Email_Visible))
             Case NameOf(ReadEmail)
                 ' If the read email property changes, we need to re-determine the email access string
                 RaisePropertyChanged(NameOf(EmailAccess))
