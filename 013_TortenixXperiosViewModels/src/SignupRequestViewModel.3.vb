@@ -595,7 +595,7 @@ Partial Public Class SignupRequestViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             End If
-            Return ContactID_ContactLK?.BlockAllCommunication
+            Return If(ContactID_ContactLK?.BlockAllCommunication, False)
         End Get
     End Property
 
@@ -833,7 +833,7 @@ Partial Public Class SignupRequestViewModel
                 ' unticked.
                 Return Nothing
             End If
-            Return ContactID_ContactLK?.UserArchive
+            Return If(ContactID_ContactLK?.UserArchive, False)
         End Get
     End Property
 
@@ -885,7 +885,7 @@ Partial Public Class SignupRequestViewModel
                 ' flag.
                 Return Nothing
             End If
-            Return ContactID_ContactLK?.DebtorArchive
+            Return If(ContactID_ContactLK?.DebtorArchive, False)
         End Get
     End Property
 
@@ -934,7 +934,7 @@ Partial Public Class SignupRequestViewModel
                 ' Returning Nothing from a Boolean property yields False.
                 Return Nothing
             End If
-            Return ContactID_ContactLK?.SchoolArchive
+            Return If(ContactID_ContactLK?.SchoolArchive, False)
         End Get
     End Property
 
@@ -983,7 +983,7 @@ Partial Public Class SignupRequestViewModel
                 ' Returning Nothing from a Boolean property yields False.
                 Return Nothing
             End If
-            Return ContactID_ContactLK?.CentreArchive
+            Return If(ContactID_ContactLK?.CentreArchive, False)
         End Get
     End Property
 
@@ -1032,7 +1032,7 @@ Partial Public Class SignupRequestViewModel
                 ' Returning Nothing from a Boolean property yields False.
                 Return Nothing
             End If
-            Return ContactID_ContactLK?.TeacherArchive
+            Return If(ContactID_ContactLK?.TeacherArchive, False)
         End Get
     End Property
 
@@ -1081,7 +1081,7 @@ Partial Public Class SignupRequestViewModel
                 ' Returning Nothing from a Boolean property yields False.
                 Return Nothing
             End If
-            Return ContactID_ContactLK?.BookerArchive
+            Return If(ContactID_ContactLK?.BookerArchive, False)
         End Get
     End Property
 
@@ -1130,7 +1130,7 @@ Partial Public Class SignupRequestViewModel
                 ' Returning Nothing from a Boolean property yields False.
                 Return Nothing
             End If
-            Return ContactID_ContactLK?.PupilArchive
+            Return If(ContactID_ContactLK?.PupilArchive, False)
         End Get
     End Property
 
@@ -1179,7 +1179,7 @@ Partial Public Class SignupRequestViewModel
                 ' Returning Nothing from a Boolean property yields False.
                 Return Nothing
             End If
-            Return ContactID_ContactLK?.RepairerArchive
+            Return If(ContactID_ContactLK?.RepairerArchive, False)
         End Get
     End Property
 
@@ -1228,7 +1228,7 @@ Partial Public Class SignupRequestViewModel
                 ' Returning Nothing from a Boolean property yields False.
                 Return Nothing
             End If
-            Return ContactID_ContactLK?.CustomerArchive
+            Return If(ContactID_ContactLK?.CustomerArchive, False)
         End Get
     End Property
 
@@ -1342,7 +1342,7 @@ Partial Public Class SignupRequestViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return 1
             End If
-            Return ContactID_ContactLK?.CustomerNo
+            Return If(ContactID_ContactLK?.CustomerNo, 0)
         End Get
     End Property
 
