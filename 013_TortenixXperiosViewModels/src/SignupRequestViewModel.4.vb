@@ -217,7 +217,7 @@ Partial Public Class SignupRequestViewModel
             ' The design-mode 1 is non-zero, so the List-view check below shows the field in the
             ' designer.
             If (Bootstrapper.IsDesignMode) Then Return 1
-            Return CustomerID_CustomerLK?.CustomerNo
+            Return If(CustomerID_CustomerLK?.CustomerNo, 0)
 
         End Get
     End Property
@@ -297,7 +297,7 @@ Partial Public Class SignupRequestViewModel
     Public ReadOnly Property CustomerID_DatabaseMinorVersion As Integer
         Get
             If (Bootstrapper.IsDesignMode) Then Return 1
-            Return CustomerID_CustomerLK?.DatabaseMinorVersion
+            Return If(CustomerID_CustomerLK?.DatabaseMinorVersion, 0)
 
         End Get
     End Property
@@ -337,7 +337,7 @@ Partial Public Class SignupRequestViewModel
     Public ReadOnly Property CustomerID_SQLServer As Integer
         Get
             If (Bootstrapper.IsDesignMode) Then Return 1
-            Return CustomerID_CustomerLK?.SQLServer
+            Return If(CustomerID_CustomerLK?.SQLServer, 0)
 
         End Get
     End Property
@@ -377,7 +377,7 @@ Partial Public Class SignupRequestViewModel
     Public ReadOnly Property CustomerID_DatabasePool As Integer
         Get
             If (Bootstrapper.IsDesignMode) Then Return 1
-            Return CustomerID_CustomerLK?.DatabasePool
+            Return If(CustomerID_CustomerLK?.DatabasePool, 0)
 
         End Get
     End Property
@@ -531,7 +531,7 @@ Partial Public Class SignupRequestViewModel
     Public ReadOnly Property CustomerID_AvailableTextMsgs As Integer
         Get
             If (Bootstrapper.IsDesignMode) Then Return 1
-            Return CustomerID_CustomerLK?.AvailableTextMsgs
+            Return If(CustomerID_CustomerLK?.AvailableTextMsgs, 0)
 
         End Get
     End Property
@@ -649,7 +649,7 @@ Partial Public Class SignupRequestViewModel
             ' Design mode returns 0, which sets no flags. In the designer the formatted text is
             ' therefore empty and the List-view check hides the field.
             If (Bootstrapper.IsDesignMode) Then Return 0
-            Return CustomerID_CustomerLK?.Status
+            Return If(CustomerID_CustomerLK?.Status, 0)
 
         End Get
     End Property
@@ -800,7 +800,7 @@ Partial Public Class SignupRequestViewModel
     Public ReadOnly Property CustomerID_PaymentProvider As Integer
         Get
             If (Bootstrapper.IsDesignMode) Then Return 1
-            Return CustomerID_CustomerLK?.PaymentProvider
+            Return If(CustomerID_CustomerLK?.PaymentProvider, 0)
 
         End Get
     End Property

@@ -359,7 +359,7 @@ Partial Public Class SignupRequestViewModel
         Return Guid.Parse("00000000-0000-0000-0000-000000000000")
       End If
 
-      Return CustomerID_CustomerLK?.APIKey0
+      Return If(CustomerID_CustomerLK?.APIKey0, Guid.Empty)
 
 
     End Get
@@ -533,7 +533,7 @@ Partial Public Class SignupRequestViewModel
         Return tblCustomer.FederatedEnum.None
       End If
 
-      Return CustomerID_CustomerLK?.Federated
+      Return If(CustomerID_CustomerLK?.Federated, 0)
 
     End Get
   End Property
@@ -648,7 +648,7 @@ Partial Public Class SignupRequestViewModel
         Return 1
       End If
 
-      Return CustomerID_CustomerLK?.CustomerType
+      Return If(CustomerID_CustomerLK?.CustomerType, 0)
 
     End Get
   End Property
