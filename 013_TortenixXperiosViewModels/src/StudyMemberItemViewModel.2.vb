@@ -404,7 +404,7 @@ Partial Public Class StudyMemberItemViewModel
             ' picked.
             If Not value Then
                 Subsidy = Nothing
-            ElseIf AvailableSubsidyLK.Count = 0 Then
+            ElseIf AvailableSubsidyLK Is Nothing OrElse AvailableSubsidyLK.Count = 0 Then
                 BaseViewModel.DisplayMessage("Select " & Subsidy_Label, "No 'Subsidys' found. Please close this form and define at least one 'Subsidy' in order to select this option")
             Else
                 Subsidy_SubsidyLK = AvailableSubsidyLK(0)

@@ -298,7 +298,7 @@ Partial Public Class StudyMemberItemViewModel
             If Not value Then
                 'Not Selected
                 Me.Bursary1 = Nothing
-            ElseIf Me.AvailableBursaryLK.Count = 0 Then
+            ElseIf Me.AvailableBursaryLK Is Nothing OrElse Me.AvailableBursaryLK.Count = 0 Then
                 ' With no bursaries available the value stays empty. The IsChecked event raised
                 ' below then makes the bound check box read HasValue again and fall back to
                 ' unchecked.
@@ -546,7 +546,7 @@ Partial Public Class StudyMemberItemViewModel
             If Not value Then
                 'Not Selected
                 Me.Bursary2 = Nothing
-            ElseIf Me.AvailableBursaryLK.Count = 0 Then
+            ElseIf Me.AvailableBursaryLK Is Nothing OrElse Me.AvailableBursaryLK.Count = 0 Then
                 ' With no bursaries available Bursary2 stays empty, and the IsChecked event below
                 ' makes the check box fall back to unchecked.
                 DisplayMessage("Select " & Me.Bursary2_Label, "No 'Bursarys' found. Please close this form and define at least one 'Bursary' in order to select this option")
