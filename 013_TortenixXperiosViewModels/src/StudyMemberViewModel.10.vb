@@ -190,7 +190,7 @@ Partial Public Class StudyMemberViewModel
         Get
             ' The design-mode sample is False, so the designer shows an unticked flag.
             If IsDesignMode Then Return False
-            Return PupilID_PupilLK?.FSM
+            Return If(PupilID_PupilLK?.FSM, False)
         End Get
     End Property
 
@@ -235,7 +235,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_PupilPremium As Boolean
         Get
             If IsDesignMode Then Return False
-            Return PupilID_PupilLK?.PupilPremium
+            Return If(PupilID_PupilLK?.PupilPremium, False)
         End Get
     End Property
 
@@ -660,7 +660,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_ConsentGiven1 As Boolean
         Get
             If IsDesignMode Then Return False
-            Return PupilID_PupilLK?.ConsentGiven1
+            Return If(PupilID_PupilLK?.ConsentGiven1, False)
         End Get
     End Property
 
@@ -705,7 +705,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_ConsentGiven2 As Boolean
         Get
             If IsDesignMode Then Return False
-            Return PupilID_PupilLK?.ConsentGiven2
+            Return If(PupilID_PupilLK?.ConsentGiven2, False)
         End Get
     End Property
 
@@ -748,7 +748,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_ConsentGiven3 As Boolean
         Get
             If IsDesignMode Then Return False
-            Return PupilID_PupilLK?.ConsentGiven3
+            Return If(PupilID_PupilLK?.ConsentGiven3, False)
         End Get
     End Property
 
@@ -791,7 +791,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_ConsentGiven4 As Boolean
         Get
             If IsDesignMode Then Return False
-            Return PupilID_PupilLK?.ConsentGiven4
+            Return If(PupilID_PupilLK?.ConsentGiven4, False)
         End Get
     End Property
 
@@ -834,7 +834,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_ConsentGiven5 As Boolean
         Get
             If IsDesignMode Then Return False
-            Return PupilID_PupilLK?.ConsentGiven5
+            Return If(PupilID_PupilLK?.ConsentGiven5, False)
         End Get
     End Property
 
@@ -877,7 +877,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_ConsentGiven6 As Boolean
         Get
             If IsDesignMode Then Return False
-            Return PupilID_PupilLK?.ConsentGiven6
+            Return If(PupilID_PupilLK?.ConsentGiven6, False)
         End Get
     End Property
 

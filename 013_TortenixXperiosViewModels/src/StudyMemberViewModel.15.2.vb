@@ -35,7 +35,7 @@ Partial Public Class StudyMemberViewModel
             If Bootstrapper.IsDesignMode Then
                 returnValue = False
             Else
-                returnValue = PupilID_PupilLK?.Archive
+                returnValue = If(PupilID_PupilLK?.Archive, False)
             End If
 
             Return returnValue

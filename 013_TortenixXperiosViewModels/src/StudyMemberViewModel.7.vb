@@ -534,7 +534,7 @@ Partial Public Class StudyMemberViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return 1
             Else
-                Return PupilID_PupilLK?.PupilNo
+                Return If(PupilID_PupilLK?.PupilNo, 0)
             End If
 
         End Get
@@ -820,7 +820,7 @@ Partial Public Class StudyMemberViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return PupilID_PupilLK?.SEND
+                Return If(PupilID_PupilLK?.SEND, False)
             End If
 
         End Get
@@ -866,7 +866,7 @@ Partial Public Class StudyMemberViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return PupilID_PupilLK?.LookedAfterChild
+                Return If(PupilID_PupilLK?.LookedAfterChild, False)
             End If
 
         End Get
@@ -910,7 +910,7 @@ Partial Public Class StudyMemberViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return PupilID_PupilLK?.Adult
+                Return If(PupilID_PupilLK?.Adult, False)
             End If
 
         End Get
