@@ -336,8 +336,8 @@ Partial Public Class StudyMemberViewModel
         Get
             If IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ' Without an applicant lookup the null-conditional yields Nothing, which this Guid
-            ' property returns as the default Guid rather than Nothing.
-            Return AuditionApplicant_AuditionApplicantLK?.Audition
+            ' property returns as Guid.Empty.
+            Return If(AuditionApplicant_AuditionApplicantLK?.Audition, Guid.Empty)
         End Get
     End Property
     Public ReadOnly Property AuditionApplicant_Audition_Label As String

@@ -29,7 +29,7 @@ Partial Public Class StudyMemberViewModel
             ' Date.MinValue, so AutoHide keeps the field shown in the designer.
             If Bootstrapper.IsDesignMode Then Return "01-Jan-2000"
 
-            Return AuditionApplicant_AuditionApplicantLK?.ApplicationDateTime
+            Return If(AuditionApplicant_AuditionApplicantLK?.ApplicationDateTime, Date.MinValue)
         End Get
     End Property
     ''' <summary> Return Formatted ApplicationDateTime </summary>
@@ -122,7 +122,7 @@ Partial Public Class StudyMemberViewModel
             ' and the formatted value shows a currency amount.
             If Bootstrapper.IsDesignMode Then Return 1
 
-            Return AuditionApplicant_AuditionApplicantLK?.Fee
+            Return If(AuditionApplicant_AuditionApplicantLK?.Fee, 0D)
         End Get
     End Property
     ''' <summary> Return Formatted Fee </summary>
@@ -210,7 +210,7 @@ Partial Public Class StudyMemberViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return 1
 
-            Return AuditionApplicant_AuditionApplicantLK?.DiscountCodeAmt
+            Return If(AuditionApplicant_AuditionApplicantLK?.DiscountCodeAmt, 0D)
         End Get
     End Property
     ''' <summary> Return Formatted DiscountCodeAmt </summary>
@@ -339,7 +339,7 @@ Partial Public Class StudyMemberViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return 1
 
-            Return AuditionApplicant_AuditionApplicantLK?.Bursary1Amt
+            Return If(AuditionApplicant_AuditionApplicantLK?.Bursary1Amt, 0D)
         End Get
     End Property
     ''' <summary> Return Formatted Bursary1Amt </summary>
@@ -388,7 +388,7 @@ Partial Public Class StudyMemberViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return 1
 
-            Return AuditionApplicant_AuditionApplicantLK?.Bursary2Amt
+            Return If(AuditionApplicant_AuditionApplicantLK?.Bursary2Amt, 0D)
         End Get
     End Property
     ''' <summary> Return Formatted Bursary2Amt </summary>
