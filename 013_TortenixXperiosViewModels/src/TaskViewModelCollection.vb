@@ -104,7 +104,11 @@ Partial Public MustInherit Class TaskViewModelCollection
                     ' busy until ProcessTaskAsync completes.
                     Task.Run(Async Function()
                                  XperiosViewModel.DesktopTasksViewModel.IsBusy = True
-                                 Await ProcessTaskAsync(SelectedItem)
+                                 Try
+                                     Await ProcessTaskAsync(Value)
+                                 Catch ex As Exception
+                                     DisplayErrorMessage("Display Task", ex, True)
+                                 End Try
                                  XperiosViewModel.DesktopTasksViewModel.IsBusy = False
                              End Function)
                 End If
