@@ -198,7 +198,7 @@ Partial Public Class TeacherPayClaimViewModel
             Else
                 ' With no pay scales to choose from, the user is told to define one and
                 ' PayScale stays empty; only the IsChecked flag below is still recorded.
-                If AvailablePayScaleLK.Count = 0 Then
+                If AvailablePayScaleLK Is Nothing OrElse AvailablePayScaleLK.Count = 0 Then
                     DisplayMessage("Select " & PayScale_Label, "No 'Pay Scales' found. Please close this form and define at least one 'Pay Scale' in order to select this option")
                 Else
                     ' Ticking the box picks the first entry in AvailablePayScaleLK as the
@@ -841,7 +841,7 @@ Partial Public Class TeacherPayClaimViewModel
             Else
                 ' With no task results available, the user is told to define one and
                 ' TaskResult stays empty; only the IsChecked flag below is still recorded.
-                If AvailableTaskResultLK.Count = 0 Then
+                If AvailableTaskResultLK Is Nothing OrElse AvailableTaskResultLK.Count = 0 Then
                     DisplayMessage("Select " & TaskResult_Label, "No 'Task Results' found. Please close this form and define at least one 'Task Result' in order to select this option")
                 Else
                     ' Ticking the box picks the first entry in AvailableTaskResultLK as the
