@@ -707,10 +707,9 @@ Namespace Global.Tortenix.Xperios.ViewModels
                     ' visibility check below therefore hides the field.
                     Return Nothing
                 Else
-                    ' Reads .Value of a nullable DateTime, so ItemModel.StartDateTime must hold a
-                    ' date whenever a model is attached. An empty value throws here instead of
-                    ' returning a default.
-                    Return ItemModel.StartDateTime.Value
+                    ' An empty ItemModel.StartDateTime, as on a new record, is read as
+                    ' Date.MinValue.
+                    Return ItemModel.StartDateTime.GetValueOrDefault()
                 End If
             End Get
 
