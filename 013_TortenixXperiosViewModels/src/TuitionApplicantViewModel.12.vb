@@ -747,7 +747,7 @@ Public Partial Class TuitionApplicantViewModel
                 Return False
             End If
             ' Read through the same booker lookup as every other Booker_* value.
-            Return Me.Booker_BookerLK?.BlockAllCommunication
+            Return If(Me.Booker_BookerLK?.BlockAllCommunication, False)
         End Get
     End Property
 
