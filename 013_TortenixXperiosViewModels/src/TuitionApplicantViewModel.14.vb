@@ -96,7 +96,7 @@ Partial Public Class TuitionApplicantViewModel
             Else
                 ' The category is stored as a plain Integer and compared against contactTypeEnum
                 ' members, so the enum values must match what tblContact holds.
-                Return Me.VenueContactID_ContactLK?.ContactCategory
+                Return If(Me.VenueContactID_ContactLK?.ContactCategory, 0)
             End If
         End Get
     End Property
@@ -598,7 +598,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.VenueContactID_ContactLK?.Longitude
+                Return If(Me.VenueContactID_ContactLK?.Longitude, 0)
             End If
         End Get
     End Property
@@ -655,7 +655,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.VenueContactID_ContactLK?.Latitude
+                Return If(Me.VenueContactID_ContactLK?.Latitude, 0)
             End If
         End Get
     End Property
@@ -711,7 +711,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.VenueContactID_ContactLK?.BlockAllCommunication
+                Return If(Me.VenueContactID_ContactLK?.BlockAllCommunication, False)
             End If
         End Get
     End Property
@@ -890,7 +890,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.VenueContactID_ContactLK?.UserArchive
+                Return If(Me.VenueContactID_ContactLK?.UserArchive, False)
             End If
         End Get
     End Property
@@ -936,7 +936,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.VenueContactID_ContactLK?.DebtorArchive
+                Return If(Me.VenueContactID_ContactLK?.DebtorArchive, False)
             End If
         End Get
     End Property
@@ -979,7 +979,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.VenueContactID_ContactLK?.SchoolArchive
+                Return If(Me.VenueContactID_ContactLK?.SchoolArchive, False)
             End If
         End Get
     End Property
@@ -1022,7 +1022,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.VenueContactID_ContactLK?.CentreArchive
+                Return If(Me.VenueContactID_ContactLK?.CentreArchive, False)
             End If
         End Get
     End Property
