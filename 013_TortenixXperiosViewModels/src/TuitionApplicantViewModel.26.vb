@@ -471,7 +471,7 @@ Partial Public Class TuitionApplicantViewModel
                 ' through the same Select Case as a stored value.
                 Return Nothing
             Else
-                Return ProspectusItem_ProspectusItemLK?.Frequency
+                Return If(ProspectusItem_ProspectusItemLK?.Frequency, 0)
             End If
         End Get
     End Property
@@ -612,7 +612,7 @@ Partial Public Class TuitionApplicantViewModel
                 ' keeps the field visible in the designer.
                 Return 1
             Else
-                Return ProspectusItem_ProspectusItemLK?.MinimumFrequencyUnit
+                Return If(ProspectusItem_ProspectusItemLK?.MinimumFrequencyUnit, 0)
             End If
         End Get
     End Property
@@ -666,7 +666,7 @@ Partial Public Class TuitionApplicantViewModel
                 ' field.
                 Return 1
             Else
-                Return ProspectusItem_ProspectusItemLK?.MaximumFrequencyUnit
+                Return If(ProspectusItem_ProspectusItemLK?.MaximumFrequencyUnit, 0)
             End If
         End Get
     End Property
@@ -771,7 +771,7 @@ Partial Public Class TuitionApplicantViewModel
                 ' unset.
                 Return Nothing
             Else
-                Return ProspectusItem_ProspectusItemLK?.TeacherApprovalRequired
+                Return If(ProspectusItem_ProspectusItemLK?.TeacherApprovalRequired, False)
             End If
         End Get
     End Property
@@ -821,7 +821,7 @@ Partial Public Class TuitionApplicantViewModel
                 ' linked to terms.
                 Return Nothing
             Else
-                Return ProspectusItem_ProspectusItemLK?.LinkedToTerms
+                Return If(ProspectusItem_ProspectusItemLK?.LinkedToTerms, False)
             End If
         End Get
     End Property
@@ -868,7 +868,7 @@ Partial Public Class TuitionApplicantViewModel
                 ' Returns 1 so a designer List view still shows the field; 0 would hide it.
                 Return 1
             Else
-                Return ProspectusItem_ProspectusItemLK?.Term1Sessions
+                Return If(ProspectusItem_ProspectusItemLK?.Term1Sessions, 0)
             End If
         End Get
     End Property
@@ -918,7 +918,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return ProspectusItem_ProspectusItemLK?.Term2Sessions
+                Return If(ProspectusItem_ProspectusItemLK?.Term2Sessions, 0)
             End If
         End Get
     End Property
@@ -967,7 +967,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return ProspectusItem_ProspectusItemLK?.Term3Sessions
+                Return If(ProspectusItem_ProspectusItemLK?.Term3Sessions, 0)
             End If
         End Get
     End Property
@@ -1016,7 +1016,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return ProspectusItem_ProspectusItemLK?.Term4Sessions
+                Return If(ProspectusItem_ProspectusItemLK?.Term4Sessions, 0)
             End If
         End Get
     End Property
