@@ -404,7 +404,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then Return 1
             ' The category is stored as a Byte and turned into text through
             ' ServiceTypeCategoryEnum in the formatted property below.
-            Return ServiceType_ServiceTypeLK?.ServiceTypeCategory
+            Return (ServiceType_ServiceTypeLK?.ServiceTypeCategory).GetValueOrDefault()
         End Get
     End Property
 
@@ -517,7 +517,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_LedgerCode As System.Guid
         Get
             If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return ServiceType_ServiceTypeLK?.LedgerCode
+            Return (ServiceType_ServiceTypeLK?.LedgerCode).GetValueOrDefault()
         End Get
     End Property
 
@@ -851,7 +851,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             ' Design mode shows the option as off.
             If Bootstrapper.IsDesignMode Then Return False
-            Return ServiceType_ServiceTypeLK?.OfferDiscountCodes
+            Return (ServiceType_ServiceTypeLK?.OfferDiscountCodes).GetValueOrDefault()
         End Get
     End Property
 
@@ -893,7 +893,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             ' Being a Byte, the number of days offers stay open ranges from 0 to 255.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return ServiceType_ServiceTypeLK?.DaysOffersOpen
+            Return (ServiceType_ServiceTypeLK?.DaysOffersOpen).GetValueOrDefault()
         End Get
     End Property
 

@@ -139,7 +139,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return 1
             Else
-                Return Me.ServiceType_ServiceTypeLK?.StartDateOverrun
+                Return (Me.ServiceType_ServiceTypeLK?.StartDateOverrun).GetValueOrDefault()
             End If
         End Get
     End Property
@@ -269,7 +269,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.AutoSchedule
+                Return (Me.ServiceType_ServiceTypeLK?.AutoSchedule).GetValueOrDefault()
             End If
         End Get
     End Property
@@ -305,7 +305,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.ProgressActivitiesDiscountsReApply
+                Return (Me.ServiceType_ServiceTypeLK?.ProgressActivitiesDiscountsReApply).GetValueOrDefault()
             End If
         End Get
     End Property
@@ -341,7 +341,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.IncludeTimeInOfferEmails
+                Return (Me.ServiceType_ServiceTypeLK?.IncludeTimeInOfferEmails).GetValueOrDefault()
             End If
         End Get
     End Property
@@ -377,7 +377,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.AllowOrganisations
+                Return (Me.ServiceType_ServiceTypeLK?.AllowOrganisations).GetValueOrDefault()
             End If
         End Get
     End Property
@@ -413,7 +413,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.AllowIndividuals
+                Return (Me.ServiceType_ServiceTypeLK?.AllowIndividuals).GetValueOrDefault()
             End If
         End Get
     End Property
@@ -493,7 +493,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.SendNewApplicationToTeacherEmail
+                Return (Me.ServiceType_ServiceTypeLK?.SendNewApplicationToTeacherEmail).GetValueOrDefault()
             End If
         End Get
     End Property
@@ -529,7 +529,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.SendScheduleChangeEmail
+                Return (Me.ServiceType_ServiceTypeLK?.SendScheduleChangeEmail).GetValueOrDefault()
             End If
         End Get
     End Property
@@ -565,7 +565,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.SendCancelEmail
+                Return (Me.ServiceType_ServiceTypeLK?.SendCancelEmail).GetValueOrDefault()
             End If
         End Get
     End Property
@@ -601,7 +601,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.SendNewApplicationEmail
+                Return (Me.ServiceType_ServiceTypeLK?.SendNewApplicationEmail).GetValueOrDefault()
             End If
         End Get
     End Property
@@ -722,7 +722,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.Requires2ndContact
+                Return (Me.ServiceType_ServiceTypeLK?.Requires2ndContact).GetValueOrDefault()
             End If
         End Get
     End Property
@@ -758,7 +758,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.RequiresDoctorDetails
+                Return (Me.ServiceType_ServiceTypeLK?.RequiresDoctorDetails).GetValueOrDefault()
             End If
         End Get
     End Property
@@ -794,7 +794,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return Me.ServiceType_ServiceTypeLK?.AutoGenerateCredits
+                Return (Me.ServiceType_ServiceTypeLK?.AutoGenerateCredits).GetValueOrDefault()
             End If
         End Get
     End Property
@@ -830,7 +830,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return 1
             Else
-                Return Me.ServiceType_ServiceTypeLK?.PupilAbsentSessionsEmailsTrigger
+                Return (Me.ServiceType_ServiceTypeLK?.PupilAbsentSessionsEmailsTrigger).GetValueOrDefault()
             End If
         End Get
     End Property

@@ -26,7 +26,7 @@ Partial Public Class TuitionApplicantViewModel
             End If
             ' The value is read from the linked service type record through
             ' ServiceType_ServiceTypeLK, not from the application itself.
-            Return Me.ServiceType_ServiceTypeLK?.PupilAbsentSessionsMax
+            Return (Me.ServiceType_ServiceTypeLK?.PupilAbsentSessionsMax).GetValueOrDefault()
         End Get
     End Property
 
@@ -74,7 +74,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             End If
-            Return Me.ServiceType_ServiceTypeLK?.RequestDOBIfAdult
+            Return (Me.ServiceType_ServiceTypeLK?.RequestDOBIfAdult).GetValueOrDefault()
         End Get
     End Property
 
@@ -256,7 +256,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             End If
-            Return Me.ServiceType_ServiceTypeLK?.SendServiceRequestAndChangeEmail
+            Return (Me.ServiceType_ServiceTypeLK?.SendServiceRequestAndChangeEmail).GetValueOrDefault()
         End Get
     End Property
 
@@ -293,7 +293,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             End If
-            Return Me.ServiceType_ServiceTypeLK?.AllowRequestWithdrawal
+            Return (Me.ServiceType_ServiceTypeLK?.AllowRequestWithdrawal).GetValueOrDefault()
         End Get
     End Property
 
@@ -330,7 +330,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             End If
-            Return Me.ServiceType_ServiceTypeLK?.AllowRequestModification
+            Return (Me.ServiceType_ServiceTypeLK?.AllowRequestModification).GetValueOrDefault()
         End Get
     End Property
 
@@ -367,7 +367,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             End If
-            Return Me.ServiceType_ServiceTypeLK?.SLABased
+            Return (Me.ServiceType_ServiceTypeLK?.SLABased).GetValueOrDefault()
         End Get
     End Property
 
@@ -515,7 +515,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             End If
-            Return Me.ServiceType_ServiceTypeLK?.ProgressActivitiesToNewActivityPlan
+            Return (Me.ServiceType_ServiceTypeLK?.ProgressActivitiesToNewActivityPlan).GetValueOrDefault()
         End Get
     End Property
 
