@@ -86,7 +86,7 @@ Partial Public Class TuitionApplicantViewModel
                 Return 1
             End If
 
-            Return ProgressedFrom_TuitionApplicantLK?.VATRate
+            Return If(ProgressedFrom_TuitionApplicantLK?.VATRate, 0)
         End Get
     End Property
 
@@ -159,7 +159,7 @@ Partial Public Class TuitionApplicantViewModel
                 Return 1
             End If
 
-            Return ProgressedFrom_TuitionApplicantLK?.Fee
+            Return If(ProgressedFrom_TuitionApplicantLK?.Fee, 0D)
         End Get
     End Property
 

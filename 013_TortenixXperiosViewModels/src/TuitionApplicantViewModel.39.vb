@@ -449,7 +449,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             ' The design-mode value is False, which still counts as visible under the rule below.
             If Bootstrapper.IsDesignMode Then Return False
-            Return ProgressedFrom_TuitionApplicantLK?.HireRequired
+            Return If(ProgressedFrom_TuitionApplicantLK?.HireRequired, False)
         End Get
     End Property
 
@@ -606,7 +606,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_Activity As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return ProgressedFrom_TuitionApplicantLK?.Activity
+            Return If(ProgressedFrom_TuitionApplicantLK?.Activity, Guid.Empty)
         End Get
     End Property
 
@@ -859,7 +859,7 @@ Partial Public Class TuitionApplicantViewModel
             ' A design-mode amount of 1 rather than 0 means the field passes the zero check below
             ' and stays visible in the designer.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return ProgressedFrom_TuitionApplicantLK?.Bursary1Amt
+            Return If(ProgressedFrom_TuitionApplicantLK?.Bursary1Amt, 0D)
         End Get
     End Property
 
@@ -979,7 +979,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             ' Returning 1 keeps the field past the zero check in design mode, as for Bursary 1.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return ProgressedFrom_TuitionApplicantLK?.Bursary2Amt
+            Return If(ProgressedFrom_TuitionApplicantLK?.Bursary2Amt, 0D)
         End Get
     End Property
 
