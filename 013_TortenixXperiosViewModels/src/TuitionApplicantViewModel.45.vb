@@ -49,7 +49,7 @@ Partial Public Class TuitionApplicantViewModel
                 ' field without a linked application.
                 Return 1
             Else
-                Return TransferedFrom_TuitionApplicantLK?.Bursary1Amt
+                Return If(TransferedFrom_TuitionApplicantLK?.Bursary1Amt, 0D)
             End If
         End Get
     End Property
@@ -143,7 +143,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return TransferedFrom_TuitionApplicantLK?.Bursary2Amt
+                Return If(TransferedFrom_TuitionApplicantLK?.Bursary2Amt, 0D)
             End If
         End Get
     End Property
@@ -313,7 +313,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return TransferedFrom_TuitionApplicantLK?.Discount
+                Return If(TransferedFrom_TuitionApplicantLK?.Discount, 0D)
             End If
         End Get
     End Property
