@@ -114,9 +114,9 @@ Partial Public Class TuitionApplicantViewModel
             Dim [nothing] As String = ""
             ' The date fields use CurrentUICulture, so month abbreviations follow the UI language.
             ' "dd-MMM-yy" gives a two-digit day, an abbreviated month name and a two-digit year.
-            ' When the field is shown outside View mode with no hire loaded, the MinValue
-            ' fallback is formatted like any other date.
-            If Not UserGetFormattedValue("HireID_ApplicationDateTime", [nothing]) Then [nothing] = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", HireID_ApplicationDateTime)
+            ' With no hire loaded, the MinValue fallback gives an empty string, as an empty
+            ' nullable date does.
+            If Not UserGetFormattedValue("HireID_ApplicationDateTime", [nothing]) AndAlso HireID_ApplicationDateTime <> DateTime.MinValue Then [nothing] = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", HireID_ApplicationDateTime)
             Return [nothing]
         End Get
     End Property
