@@ -588,7 +588,7 @@ Partial Public Class TuitionApplicantViewModel
             If IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ElseIf ItemModel IsNot Nothing Then
-                Return ItemModel.ServiceType
+                Return ItemModel.ServiceType.GetValueOrDefault()
             ElseIf LKTuitionApplicantViewModel IsNot Nothing Then
                 Return LKTuitionApplicantViewModel.GetValue(Of Guid)("ServiceType")
             Else
@@ -599,7 +599,7 @@ Partial Public Class TuitionApplicantViewModel
         End Get
         Set(value As Guid)
             If Not ItemModel Is Nothing Then
-                Dim oldValue As Guid = ItemModel.ServiceType
+                Dim oldValue As Guid = ItemModel.ServiceType.GetValueOrDefault()
                 Dim IsModified = ChangePropertyValue(ItemModel.ServiceType, value, "ServiceType")
                 If IsModified Then
                     RaisePropertyChanged("ServiceType")
