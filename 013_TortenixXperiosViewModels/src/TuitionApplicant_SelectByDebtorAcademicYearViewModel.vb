@@ -342,7 +342,8 @@ Public Class TuitionApplicant_SelectByDebtorAcademicYearViewModel
             If Not value Then
                 ActivityRate = Nothing
             Else
-                ActivityRate = Nothing
+                ' Ticking keeps the chosen activity rate; only an empty box stays empty.
+                If Not ActivityRate.HasValue Then ActivityRate = Nothing
             End If
 
             RaisePropertyChanged("ActivityRate_IsChecked")
@@ -524,7 +525,8 @@ Public Class TuitionApplicant_SelectByDebtorAcademicYearViewModel
             If Not value Then
                 Booker = Nothing
             Else
-                Booker = Nothing
+                ' Ticking keeps the chosen booker; only an empty box stays empty.
+                If Not Booker.HasValue Then Booker = Nothing
             End If
 
             RaisePropertyChanged("Booker_IsChecked")
@@ -897,7 +899,8 @@ Public Class TuitionApplicant_SelectByDebtorAcademicYearViewModel
             If Not value Then
                 Debtor = Nothing
             Else
-                Debtor = Nothing
+                ' Ticking keeps the chosen debtor; only an empty box stays empty.
+                If Not Debtor.HasValue Then Debtor = Nothing
             End If
 
             RaisePropertyChanged("Debtor_IsChecked")
@@ -1202,7 +1205,8 @@ Public Class TuitionApplicant_SelectByDebtorAcademicYearViewModel
             If Not value Then
                 ProgressedFrom = Nothing
             Else
-                ProgressedFrom = Nothing
+                ' Ticking keeps the chosen application it progressed from; only an empty box stays empty.
+                If Not ProgressedFrom.HasValue Then ProgressedFrom = Nothing
             End If
 
             RaisePropertyChanged("ProgressedFrom_IsChecked")
@@ -1290,7 +1294,8 @@ Public Class TuitionApplicant_SelectByDebtorAcademicYearViewModel
             If Not value Then
                 ProspectusItem = Nothing
             Else
-                ProspectusItem = Nothing
+                ' Ticking keeps the chosen prospectus item; only an empty box stays empty.
+                If Not ProspectusItem.HasValue Then ProspectusItem = Nothing
             End If
 
             RaisePropertyChanged("ProspectusItem_IsChecked")
@@ -1682,7 +1687,8 @@ Public Class TuitionApplicant_SelectByDebtorAcademicYearViewModel
             If Not value Then
                 Remission = Nothing
             Else
-                Remission = Nothing
+                ' Ticking keeps the chosen remission; only an empty box stays empty.
+                If Not Remission.HasValue Then Remission = Nothing
             End If
 
             RaisePropertyChanged("Remission_IsChecked")
@@ -2238,7 +2244,8 @@ Public Class TuitionApplicant_SelectByDebtorAcademicYearViewModel
             If Not value Then
                 Subject = Nothing
             Else
-                Subject = Nothing
+                ' Ticking keeps the chosen subject; only an empty box stays empty.
+                If Not Subject.HasValue Then Subject = Nothing
             End If
 
             RaisePropertyChanged("Subject_IsChecked")
