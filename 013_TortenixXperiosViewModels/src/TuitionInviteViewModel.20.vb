@@ -85,7 +85,7 @@ Partial Public Class TuitionInviteViewModel
         Get
             'Avoid null reference warning (not validated) - by default we set it to NULL
             If Bootstrapper.IsDesignMode Then Return 1D
-            Return Me.TuitionApplicant_TuitionApplicantLK?.Discount
+            Return If(Me.TuitionApplicant_TuitionApplicantLK?.Discount, 0D)
         End Get
     End Property
     Public ReadOnly Property TuitionApplicant_Discount_Formatted As String
@@ -133,7 +133,7 @@ Partial Public Class TuitionInviteViewModel
         Get
             'Avoid null reference warning (not validated) - by default we set it to NULL
             If Bootstrapper.IsDesignMode Then Return 1D
-            Return Me.TuitionApplicant_TuitionApplicantLK?.GoodsValue
+            Return If(Me.TuitionApplicant_TuitionApplicantLK?.GoodsValue, 0D)
         End Get
     End Property
     Public ReadOnly Property TuitionApplicant_GoodsValue_Formatted As String
@@ -181,7 +181,7 @@ Partial Public Class TuitionInviteViewModel
         Get
             'Avoid null reference warning (not validated) - by default we set it to NULL
             If Bootstrapper.IsDesignMode Then Return 1D
-            Return Me.TuitionApplicant_TuitionApplicantLK?.VATValue
+            Return If(Me.TuitionApplicant_TuitionApplicantLK?.VATValue, 0D)
         End Get
     End Property
     Public ReadOnly Property TuitionApplicant_VATValue_Formatted As String
