@@ -251,7 +251,7 @@ Partial Public Class TuitionInviteViewModel
             Else
                 ' With no subsidies defined, a message is shown and the value stays empty. The
                 ' IsChecked notification below then makes the checkbox show unchecked again.
-                If AvailableSubsidyLK.Count = 0 Then
+                If AvailableSubsidyLK Is Nothing OrElse AvailableSubsidyLK.Count = 0 Then
                     DisplayMessage("Select " & Me.HireSubsidy_Label, "No 'Subsidys' found. Please close this form and define at least one 'Subsidy' in order to select this option")
                 Else
                     ' Checking the box picks the first available subsidy as a default.
