@@ -72,7 +72,7 @@ Partial Public Class TuitionInviteViewModel
                     ' In View mode, visibility depends on whether a value is present, so it is
                     ' re-evaluated whenever the value changes.
                     RaisePropertyChanged("HireRemission_Visible")
-                    RaisePropertyChanged("HireRemission_HireRemissionLK")
+                    RaisePropertyChanged("HireRemission_RemissionLK")
                 End If
                 ' This runs whether or not ChangePropertyValue reported a change. Assigning the
                 ' current value again still marks the item, this view model and, when attached,
@@ -210,7 +210,7 @@ Partial Public Class TuitionInviteViewModel
                 If ChangePropertyValue(Of System.Nullable(Of Guid))(ItemModel.HireSubsidy, value, "HireSubsidy") Then
                     RaisePropertyChanged("HireSubsidy")
                     RaisePropertyChanged("HireSubsidy_Visible")
-                    RaisePropertyChanged("HireSubsidy_HireSubsidyLK")
+                    RaisePropertyChanged("HireSubsidy_SubsidyLK")
                 End If
                 ' This runs whether or not a change was reported, so reassigning the same subsidy
                 ' still marks everything as modified.
@@ -779,12 +779,11 @@ Partial Public Class TuitionInviteViewModel
         Set(value As System.Nullable(Of Guid))
             If (Not (ItemModel) Is Nothing) Then
                 Dim oOriginalValue As Nullable(Of Guid) = ItemModel.PupilID
-                ' The lookup-backed PupilID_PupilIDLK is re-notified so that any control bound to
-                ' it shows the new pupil.
+                ' PupilID_PupilLK is re-notified so that any control bound to it reads it again.
                 If ChangePropertyValue(Of System.Nullable(Of Guid))(ItemModel.PupilID, value, "PupilID") Then
                     RaisePropertyChanged("PupilID")
                     RaisePropertyChanged("PupilID_Visible")
-                    RaisePropertyChanged("PupilID_PupilIDLK")
+                    RaisePropertyChanged("PupilID_PupilLK")
                 End If
                 ItemModel.MarkAsModified()
                 If Me.Attached Then Me.ParentCollection.Modified = True

@@ -43,7 +43,7 @@ Partial Public Class TuitionInviteViewModel
                 If ChangePropertyValue(ItemModel.TuitionSubsidy, value, "TuitionSubsidy") Then
                     RaisePropertyChanged("TuitionSubsidy")
                     RaisePropertyChanged("TuitionSubsidy_Visible")
-                    RaisePropertyChanged("TuitionSubsidy_TuitionSubsidyLK")
+                    RaisePropertyChanged("TuitionSubsidy_SubsidyLK")
                 End If
 
                 ' These flags are set on every assignment, even when ChangePropertyValue
