@@ -167,7 +167,7 @@ Partial Public Class SystemManagerViewModel
             Dim uriBuilder As New UriBuilder With {
                 .Scheme = "https",
                 .Host = $"{"tortenixcustomerprivate"}.blob.core.windows.net",
-                .Path = $"{ContainerName}/{BlobName}",
+                .Path = $"{ContainerName}/{BlobName.Replace("\", "%5C")}",
                 .Query = sasToken
             }
 
