@@ -1050,7 +1050,7 @@ Partial Public Class TaskItemViewModel
                     Case 32768
                         strFormatted = "XperiosTeacher"
                     Case 4
-                        strFormatted = "Crediror"
+                        strFormatted = "Creditor"
                     Case 512
                         strFormatted = "Pupil"
                     Case 64
