@@ -137,7 +137,7 @@ Partial Public Class TuitionApplicantViewModel
             ' Design mode returns 1 so the designer has a sample year to render.
             If Bootstrapper.IsDesignMode Then Return 1
             ' Being a Byte, the school year is limited to 0 through 255.
-            Return Remission_RemissionLK?.FromSchoolYear
+            Return (Remission_RemissionLK?.FromSchoolYear).GetValueOrDefault()
         End Get
     End Property
 
@@ -179,7 +179,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property Remission_ToSchoolYear As Byte
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Remission_RemissionLK?.ToSchoolYear
+            Return (Remission_RemissionLK?.ToSchoolYear).GetValueOrDefault()
         End Get
     End Property
 

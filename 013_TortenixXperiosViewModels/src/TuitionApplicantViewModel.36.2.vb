@@ -23,7 +23,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Nothing
             End If
-            Return Remission_RemissionLK?.Archive
+            Return (Remission_RemissionLK?.Archive).GetValueOrDefault()
         End Get
     End Property
 
