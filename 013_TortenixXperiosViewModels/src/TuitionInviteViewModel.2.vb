@@ -121,7 +121,7 @@ Partial Public Class TuitionInviteViewModel
                 ' When no remission exists, a message is shown and the value stays empty. The
                 ' IsChecked notification raised below makes the binding re-read the getter, which
                 ' still returns False, so the checkbox returns to unchecked.
-                If AvailableRemissionLK.Count = 0 Then
+                If AvailableRemissionLK Is Nothing OrElse AvailableRemissionLK.Count = 0 Then
                     DisplayMessage("Select " & Me.HireRemission_Label, "No 'Remissions' found. Please close this form and define at least one 'Remission' in order to select this option")
                 Else
                     ' Checking the box picks the first available remission as a default. The user
@@ -935,7 +935,7 @@ Partial Public Class TuitionInviteViewModel
             Else
                 ' With no resource groups defined, a message is shown and the value stays empty.
                 ' The IsChecked notification below then makes the checkbox show unchecked again.
-                If AvailableResourceGroupLK.Count = 0 Then
+                If AvailableResourceGroupLK Is Nothing OrElse AvailableResourceGroupLK.Count = 0 Then
                     DisplayMessage("Select " & Me.ResourceGroup_Label, "No 'Resource Groups' found. Please close this form and define at least one 'Resource Group' in order to select this option")
                 Else
                     ' Checking the box picks the first available resource group as a default.

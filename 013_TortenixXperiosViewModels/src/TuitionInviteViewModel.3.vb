@@ -337,7 +337,7 @@ Partial Public Class TuitionInviteViewModel
                 ' With no subjects to choose from, checking only shows a message and Subject stays
                 ' unset. The notifications below still fire, so a bound checkbox re-reads HasValue
                 ' and falls back to unchecked.
-                If AvailableSubjectLK.Count = 0 Then
+                If AvailableSubjectLK Is Nothing OrElse AvailableSubjectLK.Count = 0 Then
                     DisplayMessage("Select " & Subject_Label, "No '" & "Subjects" & "' found. Please close this form and define at" &
                                " least one '" & "Subject" & "' in order to select this option")
 
@@ -1215,7 +1215,7 @@ Partial Public Class TuitionInviteViewModel
                 ' With no remissions defined, checking only shows a message and TuitionRemission
                 ' stays unset. The notifications below let a bound checkbox fall back to
                 ' unchecked.
-                If AvailableRemissionLK.Count = 0 Then
+                If AvailableRemissionLK Is Nothing OrElse AvailableRemissionLK.Count = 0 Then
                     DisplayMessage("Select " & TuitionRemission_Label, "No '" & "Remissions" & "' found. Please close this form and define at" &
                                " least one '" & "Remission" & "' in order to select this option")
 

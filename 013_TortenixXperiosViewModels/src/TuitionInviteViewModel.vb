@@ -721,7 +721,7 @@ Partial Public Class TuitionInviteViewModel
                 ' Checking the box picks the first entry of AvailableActivityRateLK. If that
                 ' list is empty, only a message is shown and no rate is assigned.
                 ' HireActivityRate then stays unset and the checked state still reads False.
-                If Me.AvailableActivityRateLK.Count = 0 Then
+                If Me.AvailableActivityRateLK Is Nothing OrElse Me.AvailableActivityRateLK.Count = 0 Then
                     DisplayMessage("Select " & Me.HireActivityRate_Label, "No 'Activity Rates' found. Please close this form and define at least one 'Activity Rate' in order to select this option")
                 Else
                     ' Checking always assigns the first available rate, even when a rate is
