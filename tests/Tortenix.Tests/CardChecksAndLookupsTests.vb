@@ -4,10 +4,11 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
-' The consultation event's and the message content template's save checks, the ledger adjustment's
-' load, the study member's save, the journal's invoice lookup, the membership's invitation lookup,
-' the membership's fee reaching its card and the group card's delete, each run from 013's view
-' models against the data server's stand-in with the customer's database picked.
+' The consultation event's and the message content template's save checks, the message's email
+' preview, the ledger adjustment's load, the study member's save, the journal's invoice lookup, the
+' membership's invitation lookup, the membership's fee reaching its card and the group card's
+' delete, each run from 013's view models against the data server's stand-in with the customer's
+' database picked.
 <Collection("LocalDatabase")>
 Public Class CardChecksAndLookupsTests
     Inherits XperiosStandInTests
@@ -66,6 +67,27 @@ Public Class CardChecksAndLookupsTests
         Dim Saved = Await Card.ProcessCommandAsync("SaveRecord")
 
         Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+    End Function
+
+    ''' <summary>
+    ''' The email preview of a message whose link has no closing brace (href="{Timetable"): it is
+    ''' built, the link left as written. The build runs on a thread of its own, stopped after a
+    ''' second, since a build that never ends doubles its document on every round.
+    ''' </summary>
+    <Fact>
+    Public Async Function EmailPreviewOfALinkWithNoClosingBraceIsBuilt() As Task
+        Await PickDatabaseAsync()
+        Dim Preview As New MessageContentTestViewModel(Nothing, Nothing) With {.MessageContentTemplate = "<a href=""{Timetable"">Timetable</a>", .SubstitutionTags = "", .SubstitutionValues = ""}
+        ' The emails' master template as the server would hand it (the stand-in keeps none); held, the
+        ' build runs to its end on the thread that starts it.
+        GetType(MessageContentTestViewModel).GetProperty("MasterTemplate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Preview, "<html><body>{Content}</body></html>")
+        Dim Build As New Threading.Thread(Sub() Preview.BuildHTMLDocAsync().Wait())
+        Build.Start()
+        Dim Ended = Build.Join(TimeSpan.FromSeconds(1))
+        If Not Ended Then Build.Abort()
+
+        Assert.True(Ended, "The preview's build did not end")
+        Assert.Contains("<a href=""{Timetable"">Timetable</a>", Preview.HTMLDoc)
     End Function
 
     <Fact>
