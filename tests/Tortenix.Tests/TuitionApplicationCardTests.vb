@@ -14,7 +14,8 @@ Imports Xunit
 ' TuitionApplicantViewModel: a transferred application shows the application it
 ' was transferred from (.47.2 TransferedFrom_TuitionApplicantLK, its select run in the background),
 ' an application in activity draws its plan's calendar from its diary (.52.2 LoadDiaryAsync), and
-' one whose remission asks for evidence loads it (.52.2 LoadTuitionApplicantRemissionEvidenceAsync),
+' one whose remission asks for evidence loads it (.52.2 LoadTuitionApplicantRemissionEvidenceAsync)
+' and, with no service type stored, reads and takes one (.5 ServiceType),
 ' through 013's TuitionApplicantViewModel against the data server's stand-in (stubs/DataServer), the
 ' picked database set up as DatabaseManagerViewModel leaves it.
 <Collection("LocalDatabase")>
@@ -118,6 +119,9 @@ Public Class TuitionApplicationCardTests
 
         Assert.True(Loaded.Success, Loaded.ErrorContext?.Message)
         Assert.Equal({"Benefit letter"}, Card.RemissionEvidenceViewModelCollection.VmList.Select(Function(x) x.ItemModel.RemissionEvidenceDsc).ToArray())
+        ' The record has no service type yet: it reads as the empty one, and one can be chosen.
+        Assert.Equal(Guid.Empty, Card.ServiceType)
+        Card.ServiceType = Guid.NewGuid
         Assert.Empty(Platform.Errors)
     End Function
 
