@@ -8,7 +8,7 @@ Imports Xunit
 ' preview, the ledger adjustment's load, the study member's save, the journal's invoice lookup, the
 ' membership's invitation lookup, the membership's fee reaching its card and the group card's
 ' delete, each run from 013's view models against the data server's stand-in with the customer's
-' database picked.
+' database picked; and a service request's venue tick box.
 <Collection("LocalDatabase")>
 Public Class CardChecksAndLookupsTests
     Inherits XperiosStandInTests
@@ -89,6 +89,16 @@ Public Class CardChecksAndLookupsTests
         Assert.True(Ended, "The preview's build did not end")
         Assert.Contains("<a href=""{Timetable"">Timetable</a>", Preview.HTMLDoc)
     End Function
+
+    <Fact>
+    Public Sub TickingAServiceRequestsVenueBoxKeepsTheVenue()
+        Dim Venue = Guid.NewGuid
+        Dim Request As New ServiceRequestViewModel(Nothing, False, New ServiceRequestModel With {.VenueID = Venue})
+
+        Request.VenueID_IsChecked = True
+
+        Assert.Equal(Venue, Request.VenueID)
+    End Sub
 
     <Fact>
     Public Async Function MembershipFeeReachesItsCardAfterAFieldChange() As Task
