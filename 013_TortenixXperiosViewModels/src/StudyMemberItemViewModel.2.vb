@@ -79,7 +79,7 @@ Partial Public Class StudyMemberItemViewModel
             ' leaves Remission unset. Otherwise the first available entry is selected.
             If Not value Then
                 Remission = Nothing
-            ElseIf AvailableRemissionLK.Count = 0 Then
+            ElseIf AvailableRemissionLK Is Nothing OrElse AvailableRemissionLK.Count = 0 Then
                 BaseViewModel.DisplayMessage("Select " & Remission_Label, "No 'Remissions' found. Please close this form and define at least one 'Remission' in order to select this option")
             Else
                 Remission_RemissionLK = AvailableRemissionLK(0)
@@ -404,7 +404,7 @@ Partial Public Class StudyMemberItemViewModel
             ' picked.
             If Not value Then
                 Subsidy = Nothing
-            ElseIf AvailableSubsidyLK.Count = 0 Then
+            ElseIf AvailableSubsidyLK Is Nothing OrElse AvailableSubsidyLK.Count = 0 Then
                 BaseViewModel.DisplayMessage("Select " & Subsidy_Label, "No 'Subsidys' found. Please close this form and define at least one 'Subsidy' in order to select this option")
             Else
                 Subsidy_SubsidyLK = AvailableSubsidyLK(0)

@@ -72,7 +72,7 @@ Partial Public Class TuitionInviteViewModel
                     ' In View mode, visibility depends on whether a value is present, so it is
                     ' re-evaluated whenever the value changes.
                     RaisePropertyChanged("HireRemission_Visible")
-                    RaisePropertyChanged("HireRemission_HireRemissionLK")
+                    RaisePropertyChanged("HireRemission_RemissionLK")
                 End If
                 ' This runs whether or not ChangePropertyValue reported a change. Assigning the
                 ' current value again still marks the item, this view model and, when attached,
@@ -121,7 +121,7 @@ Partial Public Class TuitionInviteViewModel
                 ' When no remission exists, a message is shown and the value stays empty. The
                 ' IsChecked notification raised below makes the binding re-read the getter, which
                 ' still returns False, so the checkbox returns to unchecked.
-                If AvailableRemissionLK.Count = 0 Then
+                If AvailableRemissionLK Is Nothing OrElse AvailableRemissionLK.Count = 0 Then
                     DisplayMessage("Select " & Me.HireRemission_Label, "No 'Remissions' found. Please close this form and define at least one 'Remission' in order to select this option")
                 Else
                     ' Checking the box picks the first available remission as a default. The user
@@ -210,7 +210,7 @@ Partial Public Class TuitionInviteViewModel
                 If ChangePropertyValue(Of System.Nullable(Of Guid))(ItemModel.HireSubsidy, value, "HireSubsidy") Then
                     RaisePropertyChanged("HireSubsidy")
                     RaisePropertyChanged("HireSubsidy_Visible")
-                    RaisePropertyChanged("HireSubsidy_HireSubsidyLK")
+                    RaisePropertyChanged("HireSubsidy_SubsidyLK")
                 End If
                 ' This runs whether or not a change was reported, so reassigning the same subsidy
                 ' still marks everything as modified.
@@ -251,7 +251,7 @@ Partial Public Class TuitionInviteViewModel
             Else
                 ' With no subsidies defined, a message is shown and the value stays empty. The
                 ' IsChecked notification below then makes the checkbox show unchecked again.
-                If AvailableSubsidyLK.Count = 0 Then
+                If AvailableSubsidyLK Is Nothing OrElse AvailableSubsidyLK.Count = 0 Then
                     DisplayMessage("Select " & Me.HireSubsidy_Label, "No 'Subsidys' found. Please close this form and define at least one 'Subsidy' in order to select this option")
                 Else
                     ' Checking the box picks the first available subsidy as a default.
@@ -779,12 +779,11 @@ Partial Public Class TuitionInviteViewModel
         Set(value As System.Nullable(Of Guid))
             If (Not (ItemModel) Is Nothing) Then
                 Dim oOriginalValue As Nullable(Of Guid) = ItemModel.PupilID
-                ' The lookup-backed PupilID_PupilIDLK is re-notified so that any control bound to
-                ' it shows the new pupil.
+                ' PupilID_PupilLK is re-notified so that any control bound to it reads it again.
                 If ChangePropertyValue(Of System.Nullable(Of Guid))(ItemModel.PupilID, value, "PupilID") Then
                     RaisePropertyChanged("PupilID")
                     RaisePropertyChanged("PupilID_Visible")
-                    RaisePropertyChanged("PupilID_PupilIDLK")
+                    RaisePropertyChanged("PupilID_PupilLK")
                 End If
                 ItemModel.MarkAsModified()
                 If Me.Attached Then Me.ParentCollection.Modified = True
@@ -936,7 +935,7 @@ Partial Public Class TuitionInviteViewModel
             Else
                 ' With no resource groups defined, a message is shown and the value stays empty.
                 ' The IsChecked notification below then makes the checkbox show unchecked again.
-                If AvailableResourceGroupLK.Count = 0 Then
+                If AvailableResourceGroupLK Is Nothing OrElse AvailableResourceGroupLK.Count = 0 Then
                     DisplayMessage("Select " & Me.ResourceGroup_Label, "No 'Resource Groups' found. Please close this form and define at least one 'Resource Group' in order to select this option")
                 Else
                     ' Checking the box picks the first available resource group as a default.

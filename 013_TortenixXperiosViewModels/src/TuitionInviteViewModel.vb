@@ -677,7 +677,7 @@ Partial Public Class TuitionInviteViewModel
                     ' HireActivityRate_Visible depends on HireActivityRate.HasValue in view
                     ' mode, so it is re-raised whenever the key changes.
                     RaisePropertyChanged("HireActivityRate_Visible")
-                    RaisePropertyChanged("HireActivityRate_HireActivityRateLK")
+                    RaisePropertyChanged("HireActivityRate_ActivityRateLK")
                 End If
                 Me.ItemModel.MarkAsModified()
                 If Attached Then
@@ -721,7 +721,7 @@ Partial Public Class TuitionInviteViewModel
                 ' Checking the box picks the first entry of AvailableActivityRateLK. If that
                 ' list is empty, only a message is shown and no rate is assigned.
                 ' HireActivityRate then stays unset and the checked state still reads False.
-                If Me.AvailableActivityRateLK.Count = 0 Then
+                If Me.AvailableActivityRateLK Is Nothing OrElse Me.AvailableActivityRateLK.Count = 0 Then
                     DisplayMessage("Select " & Me.HireActivityRate_Label, "No 'Activity Rates' found. Please close this form and define at least one 'Activity Rate' in order to select this option")
                 Else
                     ' Checking always assigns the first available rate, even when a rate is
@@ -1027,7 +1027,7 @@ Partial Public Class TuitionInviteViewModel
         Get
             Dim lTempStr As String = ""
             If UserGetLabelDsc("HireDiscountDsc", lTempStr) = False Then
-                lTempStr = XperiosLanguage.GetLanguageString("HireDiscountDsc", "Hire Discount")
+                lTempStr = XperiosLanguage.GetLanguageString("HireDiscountDsc", "Hire Discount Description")
             End If
             Return lTempStr
         End Get

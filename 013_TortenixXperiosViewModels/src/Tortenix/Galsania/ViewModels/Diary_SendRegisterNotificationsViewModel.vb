@@ -250,8 +250,8 @@ Namespace Global.Tortenix.Xperios.ViewModels
 
         Public ReadOnly Property ContactID_ToolTip As String
             Get
-                Dim UserDefinedValue As String = UserDefinedToolTip("Owner")
-                If UserDefinedValue = "" Then UserDefinedValue = "Enter Owner"
+                Dim UserDefinedValue As String = UserDefinedToolTip("ContactID")
+                If UserDefinedValue = "" Then UserDefinedValue = "Enter ContactID"
                 Return UserDefinedValue
             End Get
         End Property
@@ -707,19 +707,17 @@ Namespace Global.Tortenix.Xperios.ViewModels
                     ' visibility check below therefore hides the field.
                     Return Nothing
                 Else
-                    ' Reads .Value of a nullable DateTime, so ItemModel.StartDateTime must hold a
-                    ' date whenever a model is attached. An empty value throws here instead of
-                    ' returning a default.
-                    Return ItemModel.StartDateTime.Value
+                    ' An empty ItemModel.StartDateTime, as on a new record, is read as
+                    ' Date.MinValue.
+                    Return ItemModel.StartDateTime.GetValueOrDefault()
                 End If
             End Get
 
             Set(value As DateTime)
                 If ItemModel IsNot Nothing Then
-                    ' The old value is read before the new one is written. This means the setter
-                    ' also needs ItemModel.StartDateTime to already hold a date, or it throws
-                    ' before the assignment happens.
-                    Dim _OldValue As DateTime = ItemModel.StartDateTime.Value
+                    ' The old value is read before the new one is written. An empty
+                    ' ItemModel.StartDateTime is read as Date.MinValue.
+                    Dim _OldValue As DateTime = ItemModel.StartDateTime.GetValueOrDefault()
                     ' Both notifications sit inside the single-line If, so StartDateTime_Formatted
                     ' is refreshed only when the date really changed. Without the second call,
                     ' bound text showing the formatted date would go stale.
