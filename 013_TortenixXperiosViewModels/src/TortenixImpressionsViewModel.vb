@@ -155,9 +155,9 @@ Public Class TortenixImpressionsViewModel
 
         Dim Filename As String
         ' The temp name is given an .html extension so the shell opens it with the HTML handler.
-        Dim TempName As String = IO.Path.GetTempFileName
-        Filename = TempName.Replace(".tmp", ".html")
-        IO.File.Delete(TempName)
+        Filename = IO.Path.GetTempFileName.Replace(".tmp", ".html")
+        ' The empty .tmp file that GetTempFileName created is removed; only the .html copy is written.
+        IO.File.Delete(IO.Path.ChangeExtension(Filename, ".tmp"))
         ' While editing the HTML is built fresh and not cached, as further edits may follow.
         If Me.HTMLBody Is Nothing AndAlso Me.DisplayOption <> TortenixImpressions.DisplayOptionEnum.HTMLEdit Then
             Me.CreateHTML()
