@@ -189,8 +189,9 @@ Partial Public Class SystemManagerViewModel
         Catch ex As Exception
             ' Any exception, not only a connection failure, ends here, is recorded in ErrorList
             ' and is not rethrown, so the caller goes on with the next blob.
-            ErrorList.Add($"Failed to transfer blob {ID}: {ex.Message}")
-            DisplayErrorMessage("Transfer Blob", $"Failed to transfer blob {ID}: {ex.Message}", True)
+            Dim Failure As String = $"Failed to transfer blob {ID}: {ex.Message}"
+            ErrorList.Add(Failure)
+            DisplayErrorMessage("Transfer Blob", Failure, True)
         End Try
 
     End Function
