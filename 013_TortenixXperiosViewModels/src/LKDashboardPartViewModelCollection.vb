@@ -50,7 +50,7 @@ Public Class LKDashboardPartViewModelCollection
 
                 Dim filteredlist As IEnumerable(Of LKDashboardPartViewModel) = CType(GetFilteredLKList(), IEnumerable(Of LKDashboardPartViewModel))
                 If filteredlist IsNot Nothing Then
-                    Return CType(filteredlist, IEnumerable(Of LKDashboardPartViewModel))
+                    Return filteredlist
                 End If
                 ' Archived parts appear only when IncludeArchive is set. At most LookupTakeNo
                 ' items are returned either way.

@@ -108,7 +108,7 @@ Public Class LKExamSessionSubjectViewModelCollection
                 Else
                     Dim filteredList As IEnumerable(Of LKExamSessionSubjectViewModel) = CType(Me.GetFilteredLKList, IEnumerable(Of LKExamSessionSubjectViewModel))
                     If (Not filteredList Is Nothing) Then
-                        Return CType(filteredList, IEnumerable(Of LKExamSessionSubjectViewModel))
+                        Return filteredList
                     End If
 
                     ' Archived entries are hidden unless IncludeArchive is set. Either way, at

@@ -40,10 +40,10 @@ Public Class LKHireViewModelCollection
         End Get
         Set(ByVal value As ObservableCollection(Of LKHireViewModel))
             ' Detach from the old collection before replacing it.
-            If m_vmLK IsNot Nothing Then RemoveHandler CType(m_vmLK, ObservableCollection(Of LKHireViewModel)).CollectionChanged, AddressOf ListChanged
+            If m_vmLK IsNot Nothing Then RemoveHandler m_vmLK.CollectionChanged, AddressOf ListChanged
             m_vmLK = value
             If m_vmLK IsNot Nothing Then
-                AddHandler CType(m_vmLK, ObservableCollection(Of LKHireViewModel)).CollectionChanged, AddressOf ListChanged
+                AddHandler m_vmLK.CollectionChanged, AddressOf ListChanged
             End If
             RaisePropertyChanged("VMLK")
         End Set

@@ -364,7 +364,7 @@ Public Class LanguageViewModel
     Me.Attached = Attach
     Me.ComplexViewModel = ComplexViewModel
     If Attach Then
-      CType(Me.ParentCollection, LanguageViewModelCollection).VmList.Add(Me)
+      Me.ParentCollection.VmList.Add(Me)
     End If
     Me.ItemTypeDsc = "Languages"
     InitialiseViewModel()

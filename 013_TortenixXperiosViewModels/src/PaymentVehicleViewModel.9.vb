@@ -641,7 +641,7 @@ Public ReadOnly Property AcademicYear_AcademicYearDsc As String
     If IsDesignMode Then Return "(AcademicYearDsc Value)"
     ' Nothing when no academic year is linked, which the Display-mode rule treats as empty and
     ' hides.
-    Return CType(Me, PaymentVehicleViewModel)?.AcademicYear_AcademicYearLK?.AcademicYearDsc
+    Return Me.AcademicYear_AcademicYearLK?.AcademicYearDsc
   End Get
 End Property
 
@@ -682,7 +682,7 @@ Public ReadOnly Property AcademicYear_AcademicYearNo As System.Int32
   Get
     If IsDesignMode Then Return CInt("1")
     ' No linked academic year reads as 0, which hides the field in Display mode.
-    Return CType(Me, PaymentVehicleViewModel)?.AcademicYear_AcademicYearLK?.AcademicYearNo
+    Return Me.AcademicYear_AcademicYearLK?.AcademicYearNo
   End Get
 End Property
 
@@ -722,7 +722,7 @@ Public ReadOnly Property AcademicYear_DefaultFirstSession As System.DateTime
     If IsDesignMode Then Return CDate("01-Jan-2000")
     ' With no linked academic year this returns Nothing, which for a DateTime is
     ' DateTime.MinValue. The visibility check for this field compares against that value.
-    Return CType(Me, PaymentVehicleViewModel)?.AcademicYear_AcademicYearLK?.DefaultFirstSession
+    Return Me.AcademicYear_AcademicYearLK?.DefaultFirstSession
   End Get
 End Property
 
@@ -774,7 +774,7 @@ Public ReadOnly Property AcademicYear_DefaultSessions As System.Byte
   Get
     If IsDesignMode Then Return CByte("1")
     ' No linked academic year reads as 0, but the visibility rule for this field still shows it.
-    Return CType(Me, PaymentVehicleViewModel)?.AcademicYear_AcademicYearLK?.DefaultSessions
+    Return Me.AcademicYear_AcademicYearLK?.DefaultSessions
   End Get
 End Property
 
@@ -813,7 +813,7 @@ Public ReadOnly Property AcademicYear_OpenSchedule As System.Boolean
   Get
     If IsDesignMode Then Return CBool("false")
     ' No linked academic year reads as False.
-    Return CType(Me, PaymentVehicleViewModel)?.AcademicYear_AcademicYearLK?.OpenSchedule
+    Return Me.AcademicYear_AcademicYearLK?.OpenSchedule
   End Get
 End Property
 
@@ -848,7 +848,7 @@ End Property
 Public ReadOnly Property AcademicYear_OpenProgression As System.Boolean
   Get
     If IsDesignMode Then Return CBool("false")
-    Return CType(Me, PaymentVehicleViewModel)?.AcademicYear_AcademicYearLK?.OpenProgression
+    Return Me.AcademicYear_AcademicYearLK?.OpenProgression
   End Get
 End Property
 
@@ -911,7 +911,7 @@ Public ReadOnly Property AcademicYear_OpenOrganisationInvoicing As System.DateTi
     If IsDesignMode Then Return CDate("01-Jan-2000")
     ' This is nullable, unlike DefaultFirstSession, so a missing academic year stays Nothing
     ' instead of becoming MinValue.
-    Return CType(Me, PaymentVehicleViewModel)?.AcademicYear_AcademicYearLK?.OpenOrganisationInvoicing
+    Return Me.AcademicYear_AcademicYearLK?.OpenOrganisationInvoicing
   End Get
 End Property
 

@@ -59,9 +59,9 @@ Partial Public Class ProspectusItemViewModel
 
     Public Function AddProspectusItemSubject() As ProspectusItemSubjectViewModel
         Dim newItem As Models.ProspectusItemSubjectModel
-        ' DirectCast throws InvalidCastException unless ItemModel is a ProspectusItemModel.
+        ' ItemModel throws InvalidCastException unless the base model is a ProspectusItemModel.
         ' The model adds the subject row first, and the view model wraps it afterwards.
-        newItem = DirectCast(Me.ItemModel, Models.ProspectusItemModel).AddProspectusItemSubject
+        newItem = Me.ItemModel.AddProspectusItemSubject
         ' Passing Attach as True makes the new view model add itself to the subject
         ' collection's VmList. No separate add is needed here.
         Dim vm As New ProspectusItemSubjectViewModel(Me.ProspectusItemSubjectViewModelCollection, True, newItem, Nothing, False)
@@ -78,7 +78,7 @@ Partial Public Class ProspectusItemViewModel
         Dim newItem As Models.ProspectusItemLanguageModel
         ' Same order as for subjects: the model creates the language row, then the view model
         ' attaches it to the language collection.
-        newItem = DirectCast(Me.ItemModel, Models.ProspectusItemModel).AddProspectusItemLanguage
+        newItem = Me.ItemModel.AddProspectusItemLanguage
         Dim vm As New ProspectusItemLanguageViewModel(Me.ProspectusItemLanguageViewModelCollection, True, newItem, Nothing, False)
         Me.Modified = True
         ' Selecting Last relies on the new row being appended at the end of the collection

@@ -111,7 +111,7 @@ Partial Public Class PupilActivityViewModelCollection
         ' throws.
         Dim ActivityVm_Tuition As TuitionApplicantViewModel
         For Each ActivityVm_Tuition In Me.VmList.Where(Function(x) x.IsTuitionApplicantType)
-            Dim TuitionApplicantVm As TuitionApplicantViewModel = DirectCast(ActivityVm_Tuition, TuitionApplicantViewModel)
+            Dim TuitionApplicantVm As TuitionApplicantViewModel = ActivityVm_Tuition
             If TuitionApplicantVm.ItemModel IsNot Nothing AndAlso TuitionApplicantVm.ItemModel.IsUpdateRequired(ObjectStateAction) Then
                 TuitionApplicantViewModelCollection.VmList.Add(ActivityVm_Tuition)
             End If

@@ -355,7 +355,7 @@ Public Class RefundApprovalTaskViewModelCollection
     Public Overrides Async Function InitialiseDataloadAsync() As Task(Of ServerReplyContext)
 
         ' The same instance is passed as both IUpdateableViewModel arguments.
-        ContactLedgerViewModelCollection = New ContactLedgerViewModelCollection(DirectCast(Me, IUpdateableViewModel), DirectCast(Me, IUpdateableViewModel), False)
+        ContactLedgerViewModelCollection = New ContactLedgerViewModelCollection(Me, Me, False)
         Dim initReply = Await ContactLedgerViewModelCollection.InitialiseDataloadAsync()
         ' On failure the activity collection is not recreated, so it keeps its previous value,
         ' which is Nothing after ClearTaskCollection.

@@ -680,7 +680,7 @@ Partial Public Class RegisterKeyViewModel
             Await AfterGetItemAsync()
             ' This is cleared last so that writes made while loading linked tables and in
             ' AfterGetItemAsync do not leave a freshly loaded record marked as modified.
-            DirectCast(Me, RecordCardBaseViewModel(Of RegisterKeyModel)).Modified = False
+            Me.Modified = False
         End If
         Return se.ToServerReplyContext
     End Function

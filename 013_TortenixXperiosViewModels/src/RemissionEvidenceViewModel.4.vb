@@ -51,7 +51,7 @@ Partial Public Class RemissionEvidenceViewModel
             If Bootstrapper.IsDesignMode Then Return "(DiscountDsc Value)"
             ' The null-conditional returns Nothing when there is no lookup, instead of throwing.
             ' GroupMemberID_DiscountDsc_Visible relies on Nothing comparing equal to "".
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.DiscountDsc
+            Return GroupMemberID_GroupMemberLK?.DiscountDsc
         End Get
     End Property
 
@@ -171,7 +171,7 @@ Partial Public Class RemissionEvidenceViewModel
             If Bootstrapper.IsDesignMode Then Return "(Narrative Value)"
             ' Returns Nothing when there is no lookup. GroupMemberID_Narrative_Visible treats that
             ' the same as an empty narrative.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Narrative
+            Return GroupMemberID_GroupMemberLK?.Narrative
         End Get
     End Property
 
@@ -217,7 +217,7 @@ Partial Public Class RemissionEvidenceViewModel
             If Bootstrapper.IsDesignMode Then Return "(Experience Value)"
             ' Returns Nothing when there is no lookup. The View-mode test in
             ' GroupMemberID_Experience_Visible hides it the same as "".
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Experience
+            Return GroupMemberID_GroupMemberLK?.Experience
         End Get
     End Property
 
@@ -263,7 +263,7 @@ Partial Public Class RemissionEvidenceViewModel
             If Bootstrapper.IsDesignMode Then Return "(Reason Value)"
             ' Returns Nothing when there is no lookup. The View-mode test in
             ' GroupMemberID_Reason_Visible hides it the same as "".
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Reason
+            Return GroupMemberID_GroupMemberLK?.Reason
         End Get
     End Property
 
@@ -311,7 +311,7 @@ Partial Public Class RemissionEvidenceViewModel
             If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
             ' The null-conditional yields a Date? with no value when there is no lookup, so both
             ' the Formatted and Visible members see HasValue False.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.InviteAuditionSent
+            Return GroupMemberID_GroupMemberLK?.InviteAuditionSent
         End Get
     End Property
 
@@ -380,7 +380,7 @@ Partial Public Class RemissionEvidenceViewModel
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ' Yields an empty Guid? when there is no lookup. HasValue is the only presence test,
             ' so a stored Guid.Empty would still count as present.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.InviteAuditionApplicant
+            Return GroupMemberID_GroupMemberLK?.InviteAuditionApplicant
         End Get
     End Property
 
@@ -426,7 +426,7 @@ Partial Public Class RemissionEvidenceViewModel
             If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
             ' Yields a Date? with no value when there is no lookup.
             ' GroupMemberID_AuditionApprovedDate_Formatted then returns "".
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.AuditionApprovedDate
+            Return GroupMemberID_GroupMemberLK?.AuditionApprovedDate
         End Get
     End Property
 
@@ -488,7 +488,7 @@ Partial Public Class RemissionEvidenceViewModel
             If Bootstrapper.IsDesignMode Then Return "(Tags Value)"
             ' Returns Nothing when there is no lookup. GroupMemberID_Tags_Visible hides it the
             ' same as empty text in View mode.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Tags
+            Return GroupMemberID_GroupMemberLK?.Tags
         End Get
     End Property
 
@@ -533,7 +533,7 @@ Partial Public Class RemissionEvidenceViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ' Yields an empty Guid? when there is no lookup, which hides the field in View mode.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.AcademicYear
+            Return GroupMemberID_GroupMemberLK?.AcademicYear
         End Get
     End Property
 
@@ -579,7 +579,7 @@ Partial Public Class RemissionEvidenceViewModel
             If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
             ' Yields a Date? with no value when there is no lookup.
             ' GroupMemberID_OfferDate_Formatted then returns "".
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.OfferDate
+            Return GroupMemberID_GroupMemberLK?.OfferDate
         End Get
     End Property
 
@@ -644,7 +644,7 @@ Partial Public Class RemissionEvidenceViewModel
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ' Each term's invoice line is a separate nullable Guid. In View mode, a term without a
             ' line is hidden on its own, independent of the other terms.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Term1InvoiceLineID
+            Return GroupMemberID_GroupMemberLK?.Term1InvoiceLineID
         End Get
     End Property
 
@@ -690,7 +690,7 @@ Partial Public Class RemissionEvidenceViewModel
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ' Nothing when there is no lookup or no line for this term. Only this term's field is
             ' affected.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Term2InvoiceLineID
+            Return GroupMemberID_GroupMemberLK?.Term2InvoiceLineID
         End Get
     End Property
 
@@ -736,7 +736,7 @@ Partial Public Class RemissionEvidenceViewModel
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ' Nothing when there is no lookup or no line for this term. Only this term's field is
             ' affected.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Term3InvoiceLineID
+            Return GroupMemberID_GroupMemberLK?.Term3InvoiceLineID
         End Get
     End Property
 
@@ -782,7 +782,7 @@ Partial Public Class RemissionEvidenceViewModel
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ' Nothing when there is no lookup or no line for this term. Only this term's field is
             ' affected.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Term4InvoiceLineID
+            Return GroupMemberID_GroupMemberLK?.Term4InvoiceLineID
         End Get
     End Property
 
@@ -828,7 +828,7 @@ Partial Public Class RemissionEvidenceViewModel
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ' Nothing when there is no lookup or no line for this term. Only this term's field is
             ' affected.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Term5InvoiceLineID
+            Return GroupMemberID_GroupMemberLK?.Term5InvoiceLineID
         End Get
     End Property
 
@@ -874,7 +874,7 @@ Partial Public Class RemissionEvidenceViewModel
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ' Nothing when there is no lookup or no line for this term. Only this term's field is
             ' affected.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Term6InvoiceLineID
+            Return GroupMemberID_GroupMemberLK?.Term6InvoiceLineID
         End Get
     End Property
 

@@ -99,7 +99,7 @@ Public Class RepairerViewModel
         Get
             ' Falls back in order: the loaded item, then the "ID" of the lookup entry, then
             ' Guid.Empty when neither is loaded.
-            Return If(Bootstrapper.IsDesignMode, Guid.Parse("00000000-0000-0000-0000-000000000000"), If(ItemModel Is Nothing, If(LKRepairerViewModel Is Nothing, Guid.Empty, DirectCast(Me.LKRepairerViewModel, LKRepairerViewModel).GetValue(Of Guid)("ID")), ItemModel.RepairerID))
+            Return If(Bootstrapper.IsDesignMode, Guid.Parse("00000000-0000-0000-0000-000000000000"), If(ItemModel Is Nothing, If(LKRepairerViewModel Is Nothing, Guid.Empty, Me.LKRepairerViewModel.GetValue(Of Guid)("ID")), ItemModel.RepairerID))
         End Get
         Set(value As Guid)
             ' Without a loaded item the assignment is silently ignored.

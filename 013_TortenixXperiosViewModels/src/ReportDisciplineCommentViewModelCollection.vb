@@ -658,7 +658,7 @@ Public Class ReportDisciplineCommentViewModelCollection
       If Me.RootViewModel Is Nothing = False Then
         ' Progress is raised only when this collection sent models, matching the check in
         ' IncrementUpdateStages.
-        DirectCast(Me.RootViewModel, IUpdateableViewModel).UpdateProgress += 1
+        Me.RootViewModel.UpdateProgress += 1
       End If
 
     End If
