@@ -82,8 +82,7 @@ Public Class LKAuditionGenreViewModelCollection
     End Sub
 
     Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of ServerReplyContext)
-        Dim SRC As ServerReplyContext = Await Task.FromResult(Of ServerReplyContext)(New ServerReplyContext)
-        Return SRC
+        Return Await Task.FromResult(Of ServerReplyContext)(New ServerReplyContext)
     End Function
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
         Dim VMLKVMList As ServerLKModelListReplyContext(Of LKAuditionGenreModel) = Await (New DataProxy.AuditionGenreProxy).AuditionGenreLookupAsync(Predicate)

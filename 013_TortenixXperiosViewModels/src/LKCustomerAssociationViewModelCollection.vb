@@ -92,8 +92,7 @@ Public Class LKCustomerAssociationViewModelCollection
     End Sub
 
     Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of ServerReplyContext)
-        Dim _replyContext = Await Task.FromResult(New ServerReplyContext)
-        Return _replyContext
+        Return Await Task.FromResult(New ServerReplyContext)
     End Function
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)

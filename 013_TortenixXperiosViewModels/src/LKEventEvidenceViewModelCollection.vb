@@ -85,8 +85,7 @@ Public Class LKEventEvidenceViewModelCollection
 #Region "Server Lookup"
     Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of ServerReplyContext)
 
-        Dim tRs = Await Task.FromResult(New ServerReplyContext)
-        Return tRs
+        Return Await Task.FromResult(New ServerReplyContext)
 
     End Function
 

@@ -93,8 +93,7 @@ Public Class LKIssueEventViewModelCollection
     End Sub
 
     Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of ServerReplyContext)
-        Dim ctx = Await Task.FromResult(New ServerReplyContext)
-        Return ctx
+        Return Await Task.FromResult(New ServerReplyContext)
 
     End Function
 

@@ -98,8 +98,7 @@ Public Class LKTeacherPayClaimViewModelCollection
 
 
     Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of ServerReplyContext)
-        Dim OBJResult = Await Task.FromResult(New ServerReplyContext)
-        Return OBJResult
+        Return Await Task.FromResult(New ServerReplyContext)
     End Function
 
 

@@ -298,8 +298,7 @@ Partial Public Class LearningMethodViewModel
   Public Overrides Async Function GetItemAsync(ByVal ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
     Me.ID = ID
 
-    Dim SRC As ServerReplyContext = Await GetItemAsync(IncludeDependantsMask)
-    Return SRC
+    Return Await GetItemAsync(IncludeDependantsMask)
   End Function
 
   Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)

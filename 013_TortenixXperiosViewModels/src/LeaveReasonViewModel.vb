@@ -822,8 +822,7 @@ Public Class LeaveReasonViewModel
     ''' This table has no linked tables, so a default reply is returned.
     ''' </summary>
     Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-        Dim Response As ServerReplyContext = Await Task.FromResult(New ServerReplyContext)
-        Return Response
+        Return Await Task.FromResult(New ServerReplyContext)
     End Function
 
 #End Region

@@ -265,8 +265,7 @@ Public Class LKWardViewModel
 			' Nothing becomes False here, so design mode or an unloaded model counts as not
 			' archived.
 			If Bootstrapper.IsDesignMode OrElse LKWardModel Is Nothing Then Return Nothing
-			Dim x = LKWardModel?.Archive
-			Return x
+			Return LKWardModel?.Archive
 		End Get
 	End Property
 

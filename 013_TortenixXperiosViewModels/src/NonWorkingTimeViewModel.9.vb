@@ -14,8 +14,7 @@ Partial Public Class NonWorkingTimeViewModel
     ''' </summary>
     Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
         If ItemModel Is Nothing Then
-            Dim LoadReply = Await GetItemAsync()
-            Return LoadReply
+            Return Await GetItemAsync()
         End If
         Return New ServerReplyContext
     End Function

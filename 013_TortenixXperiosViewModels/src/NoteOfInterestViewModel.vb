@@ -3228,8 +3228,7 @@ Partial Public Class NoteOfInterestViewModel
     ''' lookup's "ID" column.
     ''' </summary>
     Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-        Dim ReplyContext = Await GetItemAsync(NoteOfInterest, IncludeDependantsMask)
-        Return ReplyContext
+        Return Await GetItemAsync(NoteOfInterest, IncludeDependantsMask)
     End Function
 
     ''' <summary>

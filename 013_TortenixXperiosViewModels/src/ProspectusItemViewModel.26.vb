@@ -77,13 +77,11 @@ Partial Public Class ProspectusItemViewModel
     End Function
     Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext) Implements IDragAndDropCollectionViewModel.EnsureItemLoadedAsync
         If Not ItemModel Is Nothing Then Return New ServerReplyContext
-        Dim getReply = Await GetItemAsync
-        Return getReply
+        Return Await GetItemAsync
     End Function
 
     Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-        Dim reply = Await GetItemAsync(ProspectusItem, IncludeDependantsMask)
-        Return reply
+        Return Await GetItemAsync(ProspectusItem, IncludeDependantsMask)
     End Function
     Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         'GetItem does not call   this level as it does not require the date in the ParentCOllection (we already know the ID
