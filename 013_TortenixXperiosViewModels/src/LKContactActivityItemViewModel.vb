@@ -677,7 +677,7 @@ Public Class LKContactActivityItemViewModel
     End Property
     Public ReadOnly Property IsSecureMessageSent As Boolean
         Get
-            If LKContactActivityViewModel.ContactActivityType = 11 Then
+            If LKContactActivityViewModel.ContactActivityType = ContactActivityTypeEnum.SecureMessage Then
                 Return True
             Else
                 Return False

@@ -68,7 +68,7 @@ Public Class LKResourceViewModelCollection
                 End If
                 ' Otherwise rows with status 2, the status the Disposed flag queries for, are
                 ' hidden even when loaded. The result is capped at LookupTakeNo.
-                Return VMLK.Where(Function(CurrentLK) CurrentLK.LKResourceModel.ResourceStatus <> 2).Take(XperiosViewModel.LookupTakeNo)
+                Return VMLK.Where(Function(CurrentLK) CurrentLK.LKResourceModel.ResourceStatus <> ResourceStatusEnum.Disposed).Take(XperiosViewModel.LookupTakeNo)
             Catch ex As Exception
 
             End Try

@@ -1419,7 +1419,7 @@ Partial Public Class LibraryItemViewModel
         Get
             ' Scribe items are recognised by type alone. For other types the extension is taken
             ' from the link, or from the media type when there is no link.
-            If LibraryItemType = 4 Then
+            If LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.Scribe Then
                 Return LibraryItemDisplayTypeNoEnum.Scribe
             Else
                 Dim ext As String = ""
@@ -1590,9 +1590,9 @@ Partial Public Class LibraryItemViewModel
             Dim URLVal As String = URI
             ' A private resource never exposes an address. A public one gets an address built from
             ' the customer number and the item Guid, and every other type returns URI as stored.
-            If LibraryItemType = 2 Then
+            If LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.PrivateResource Then
                 URLVal = ""
-            ElseIf LibraryItemType = 1 Then
+            ElseIf LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.PublicResource Then
                 URLVal = String.Format("https://tortenixcustomer.blob.core.windows.net/{0}/Resources/{1}", XperiosViewModel.CurrentCustomerModel.CustomerNo, LibraryItem)
             End If
             Return URLVal
@@ -1608,7 +1608,7 @@ Partial Public Class LibraryItemViewModel
         Get
             Dim Display As Boolean
             'only show the URL if this is not a private resource 
-            If LibraryItemType = 2 Then
+            If LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.PrivateResource Then
                 Display = False
             Else
                 Display = True
@@ -1621,7 +1621,7 @@ Partial Public Class LibraryItemViewModel
             Dim Display As Boolean
             ' A comparison with a Nothing type gives Nothing here, and the inner test then gives
             ' False. So the second link is shown only for a Scribe item with a non-empty URI2.
-            Dim ScribeCheck As Boolean? = LibraryItemType = 4
+            Dim ScribeCheck As Boolean? = LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.Scribe
             If ScribeCheck Is Nothing OrElse ScribeCheck Then
                 If URI2 <> "" AndAlso ScribeCheck IsNot Nothing Then
                     Display = True
@@ -1638,7 +1638,7 @@ Partial Public Class LibraryItemViewModel
     Public ReadOnly Property RequestURI As Boolean
         Get
             Dim Request As Boolean
-            If LibraryItemType = 3 Then
+            If LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.URL Then
                 Request = True
             Else
                 Request = False
@@ -1650,7 +1650,7 @@ Partial Public Class LibraryItemViewModel
     Public ReadOnly Property RequestScribe As Boolean
         Get
             Dim Request As Boolean
-            If LibraryItemType = 4 Then
+            If LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.Scribe Then
                 Request = True
             Else
                 Request = False
@@ -1674,7 +1674,7 @@ Partial Public Class LibraryItemViewModel
 
     Public ReadOnly Property TitleDownloadVisible As Boolean
         Get
-            Return Not LibraryItemType = 4
+            Return Not LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.Scribe
         End Get
     End Property
 
@@ -1683,7 +1683,7 @@ Partial Public Class LibraryItemViewModel
 
             ' A Nothing type makes this Nothing. The result also requires DisplayResourceURL, so
             ' private items never show the copy action.
-            Dim Visible As Boolean? = Not LibraryItemType = 4
+            Dim Visible As Boolean? = Not LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.Scribe
             Visible = Visible AndAlso DisplayResourceURL
             Return Visible
         End Get
@@ -1729,7 +1729,7 @@ Partial Public Class LibraryItemViewModel
                 ' Switching the type to public or private marks the resource as changed, so the
                 ' next save uploads MediaData. Any other type clears the flag, which stops a file
                 ' chosen earlier from being uploaded.
-                If LibraryItemType = 2 OrElse LibraryItemType = 1 Then
+                If LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.PrivateResource OrElse LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.PublicResource Then
                     ResourceHasChanged = True
                 Else
                     ResourceHasChanged = False
@@ -1809,7 +1809,7 @@ Partial Public Class LibraryItemViewModel
                     ' Download needs a saved record (not IsAdded) in view mode with an uploaded
                     ' type. A Nothing type compares as Nothing and does not show the button.
                     If ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode AndAlso ItemModel IsNot Nothing AndAlso Not ItemModel.IsAdded AndAlso
-                       (LibraryItemType = 2 OrElse LibraryItemType = 1) Then
+                       (LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.PrivateResource OrElse LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.PublicResource) Then
                         Show = True
                     End If
                 Case "UploadResource"
@@ -2120,11 +2120,11 @@ Partial Public Class LibraryItemViewModel
 
         ' URI = "" is also True when URI is Nothing, so a link resource (type 3) with no link at
         ' all is rejected here too.
-        If LibraryItemType = 3 AndAlso URI = "" Then
+        If LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.URL AndAlso URI = "" Then
             Dim SReply As New ServerReplyContext()
             SReply.SetError("Validation", "You have specified this resource is a Link Resource but not specified the Link", "")
             Return SReply
-        ElseIf (LibraryItemType = 2 OrElse (LibraryItemType = 1 AndAlso ObjectState = DataEnums.ObjectStateEnum.Added)) AndAlso Not ResourceHasChanged Then
+        ElseIf (LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.PrivateResource OrElse (LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.PublicResource AndAlso ObjectState = DataEnums.ObjectStateEnum.Added)) AndAlso Not ResourceHasChanged Then
             Dim SReply As New ServerReplyContext()
             SReply.SetError("Validation", "You have specified this resource is a uploaded but have not uploaded a file", "")
             Return SReply

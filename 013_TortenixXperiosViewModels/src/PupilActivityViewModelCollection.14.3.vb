@@ -252,7 +252,7 @@ Partial Public Class PupilActivityViewModelCollection
             ServiceTypeID = ServiceTypeEnum.Audition
             Dim ContactMode As Boolean = CType(PupilActivityViewModel, AuditionApplicantViewModel).ServiceType_ServiceTypeLK.SendWithdrawalEmail
 
-            MessageContentID = 111003
+            MessageContentID = MessageContentTemplateModel.MessageContentTypeEnum.AuditionWithdrawalRejected
 
         ElseIf PupilActivityViewModel.IsExamSessionServiceType Then
 
@@ -266,7 +266,7 @@ Partial Public Class PupilActivityViewModelCollection
                 ReplyEmail = .ServiceType_ServiceTypeLK.ReplyEmail
 
             End With
-            MessageContentID = 113003
+            MessageContentID = MessageContentTemplateModel.MessageContentTypeEnum.ExamWithdrawalRejected
 
         ElseIf PupilActivityViewModel.IsGroupServiceType Then
 
@@ -281,7 +281,7 @@ Partial Public Class PupilActivityViewModelCollection
 
             End With
 
-            MessageContentID = 130050
+            MessageContentID = MessageContentTemplateModel.MessageContentTypeEnum.GroupWithdrawalRejected
 
         ElseIf PupilActivityViewModel.IsStudyServiceType Then
 
@@ -296,7 +296,7 @@ Partial Public Class PupilActivityViewModelCollection
 
             End With
 
-            MessageContentID = 110027
+            MessageContentID = MessageContentTemplateModel.MessageContentTypeEnum.StudyWithdrawalRejected
 
         ElseIf PupilActivityViewModel.IsDirectTuitionServiceType Then
 
@@ -311,7 +311,7 @@ Partial Public Class PupilActivityViewModelCollection
 
             End With
 
-            MessageContentID = 115100
+            MessageContentID = MessageContentTemplateModel.MessageContentTypeEnum.TuitionWithdrawalRejected
 
         ElseIf PupilActivityViewModel.IsResourceHireServiceType Then
 
@@ -326,7 +326,7 @@ Partial Public Class PupilActivityViewModelCollection
 
             End With
 
-            MessageContentID = 140038
+            MessageContentID = MessageContentTemplateModel.MessageContentTypeEnum.HireWithdrawalRejected
 
         ElseIf PupilActivityViewModel.IsEventDelegateType Then
 
@@ -341,7 +341,7 @@ Partial Public Class PupilActivityViewModelCollection
 
             End With
 
-            MessageContentID = 112003
+            MessageContentID = MessageContentTemplateModel.MessageContentTypeEnum.EventWithdrawalRejected
 
         Else
 

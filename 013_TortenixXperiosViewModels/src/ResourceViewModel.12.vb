@@ -188,15 +188,15 @@ Partial Public Class ResourceViewModel
                     ' ResourceStatus is nullable. When it is Nothing, the comparison gives
                     ' Nothing, GetValueOrDefault gives False, and the Not makes it True. So
                     ' Dispose shows for status 0 and also when no status is set.
-                    ShowTool = Not (Me.ResourceStatus <> 0).GetValueOrDefault()
+                    ShowTool = Not (Me.ResourceStatus <> ResourceStatusEnum.Available).GetValueOrDefault()
                 Case "ResourceReStock"
                     ' Re-Stock shows for status 2 or no status, Send to Repair (next case) for
                     ' status 0 or no status, and Return from Repair for status 1 or no status.
-                    ShowTool = Not (Me.ResourceStatus <> 2).GetValueOrDefault()
+                    ShowTool = Not (Me.ResourceStatus <> ResourceStatusEnum.Disposed).GetValueOrDefault()
                 Case "ResourceToRepair"
-                    ShowTool = Not (Me.ResourceStatus <> 0).GetValueOrDefault()
+                    ShowTool = Not (Me.ResourceStatus <> ResourceStatusEnum.Available).GetValueOrDefault()
                 Case "ResourceFromRepair"
-                    ShowTool = Not (Me.ResourceStatus <> 1).GetValueOrDefault()
+                    ShowTool = Not (Me.ResourceStatus <> ResourceStatusEnum.InRepair).GetValueOrDefault()
                 Case "GridView"
                     ' GridView is shown only when tab 1 is selected.
                     ShowTool = Me.SelectedTabIndex = 1 'Only show it on the activity view.

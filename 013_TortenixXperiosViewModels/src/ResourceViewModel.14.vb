@@ -37,7 +37,7 @@ Partial Public Class ResourceViewModel
                 ' to 0.
                 DisposedOfDate = Nothing
                 DisposedOfReason = "U"
-                ResourceStatus = 0
+                ResourceStatus = ResourceStatusEnum.Available
 
                 ' The lookup model gets the same status so other views of this resource agree.
                 ' IconColour is raised because the icon depends on ResourceStatus.
@@ -104,7 +104,7 @@ Partial Public Class ResourceViewModel
                 Else
                     ' With no repair entry to return, the resource goes straight back to
                     ' status 0 without a dialog, the same as a restock.
-                    ResourceStatus = 0
+                    ResourceStatus = ResourceStatusEnum.Available
                     LKResourceViewModel.LKResourceModel.ResourceStatus = CInt(ResourceStatus)
                     RaisePropertyChanged("IconColour")
                 End If
@@ -203,15 +203,15 @@ Partial Public Class ResourceViewModel
             Case ResourceManagerViewModel.ActionModeEnum.ResourceDispose
                 DisposedOfDate = Manager.DisposedOfDate
                 DisposedOfReason = Manager.DisposedOfReason
-                ResourceStatus = 2
+                ResourceStatus = ResourceStatusEnum.Disposed
             Case ResourceManagerViewModel.ActionModeEnum.ResourceToRepair
                 ResourceRepairViewModelCollection.VmList.Add(Manager.ResourceRepairViewModel)
-                ResourceStatus = 1
+                ResourceStatus = ResourceStatusEnum.InRepair
             Case ResourceManagerViewModel.ActionModeEnum.ResourceFromRepair
                 Manager.ResourceRepairViewModel.ReturnedFromRepair = Manager.ReturnedFromRepair
                 Manager.ResourceRepairViewModel.CostOfRepair = Manager.CostOfRepair
                 Manager.ResourceRepairViewModel.Notes = Manager.Notes
-                ResourceStatus = 0
+                ResourceStatus = ResourceStatusEnum.Available
             Case ResourceManagerViewModel.ActionModeEnum.ResourceSetTeacherLocation
                 TeacherID = Manager.LKContactViewModelCollection.CurrentLKModel?.ID
                 SetResourceLocationType()

@@ -76,11 +76,11 @@ Partial Public Class ResourceViewModel
         ' Then handle the parent
 
         ' Need to see if hire is open. If not, set status to 0; if so, set status to 3
-        If Me.ResourceStatus = 3 And shouldOpen = False Then
+        If Me.ResourceStatus = ResourceStatusEnum.Assigned And shouldOpen = False Then
 
             ' Only the 3 to 0 and 0 to 3 changes are written. Any other status is left as it
             ' is.
-            Me.ResourceStatus = 0
+            Me.ResourceStatus = ResourceStatusEnum.Available
 
             Using DP As New Tortenix.Xperios.DataProxy.ResourceProxy
 
@@ -91,9 +91,9 @@ Partial Public Class ResourceViewModel
 
             End Using
 
-        ElseIf Me.ResourceStatus = 0 AndAlso shouldOpen = True Then
+        ElseIf Me.ResourceStatus = ResourceStatusEnum.Available AndAlso shouldOpen = True Then
 
-            Me.ResourceStatus = 3
+            Me.ResourceStatus = ResourceStatusEnum.Assigned
 
             Using DP As New Tortenix.Xperios.DataProxy.ResourceProxy
 
