@@ -10,7 +10,7 @@ Partial Public Class PupilActivityViewModelCollection
 
 #Region "Methods"
     ''' <summary>
-    ''' Opens the group member dialog for Offer, CreateInvoice or Create. Any other mode leaves FLAG
+    ''' Opens the group member dialog for Offer, CreateInvoice or Create. Any other mode leaves Defined
     ''' False and shows nothing, yet the result is always True.
     ''' </summary>
     Public Async Function ProcessGroupMemberAsync(GroupMemberViewModel As GroupMemberViewModel, ProcessAs As ProcessPupilActivityViewModel.ProcessAsEnum) As Task(Of Boolean)
@@ -18,17 +18,17 @@ Partial Public Class PupilActivityViewModelCollection
         ' any awaited step.
         Using TABScope = Me.ToolbarCoordinator.BeginScope
             Dim ViewModel As New ProcessGroupMemberViewModel(Me.RootViewModel, Me.ParentViewModel)
-            Dim FLAG As Boolean
+            Dim Defined As Boolean
             Dim View As Object = Nothing
             If ProcessAs = ProcessPupilActivityViewModel.ProcessAsEnum.Offer Then
                 Dim ServerReply = Await GroupMemberViewModel.EnsureItemLoadedAsync
 
-                FLAG = Await ViewModel.DefineForGroupAcceptanceOrOfferAsync(GroupMemberViewModel)
+                Defined = Await ViewModel.DefineForGroupAcceptanceOrOfferAsync(GroupMemberViewModel)
                 View = Bootstrapper.Resolve(Of IViewLoader).GetDialogView("ucAcceptGroupMember", ViewModel)
             ElseIf ProcessAs = ProcessPupilActivityViewModel.ProcessAsEnum.CreateInvoice Then
                 Dim ServerReply = Await GroupMemberViewModel.EnsureItemLoadedAsync
 
-                FLAG = Await ViewModel.DefineForCreateInvoiceAsync(GroupMemberViewModel)
+                Defined = Await ViewModel.DefineForCreateInvoiceAsync(GroupMemberViewModel)
 
                 View = Bootstrapper.Resolve(Of IViewLoader).GetDialogView("ucAcceptGroupMember", ViewModel)
             ElseIf ProcessAs = ProcessPupilActivityViewModel.ProcessAsEnum.Create Then
@@ -45,7 +45,7 @@ Partial Public Class PupilActivityViewModelCollection
                     PupilID = CType(Me.RootViewModel, PupilViewModel).PupilID
                 End If
 
-                FLAG = Await ViewModel.DefineForAddGroupMemberAsync(Me, GroupID, PupilID, GroupViewModel)
+                Defined = Await ViewModel.DefineForAddGroupMemberAsync(Me, GroupID, PupilID, GroupViewModel)
 
                 View = Bootstrapper.Resolve(Of IViewLoader).GetDialogView("ucGroupMemberAdd", ViewModel)
                 ' In Create mode the member being edited is the one the dialog built, so it
@@ -54,7 +54,7 @@ Partial Public Class PupilActivityViewModelCollection
                 GroupMemberViewModel = ViewModel.GroupMemberViewModel
             End If
 
-            If FLAG = True Then
+            If Defined = True Then
                 Dim DialogViewModel As New DisplayPanelViewModel With {
                 .View = View,
                 .ViewModel = ViewModel
@@ -83,13 +83,13 @@ Partial Public Class PupilActivityViewModelCollection
     End Function
 
     ''' <summary>
-    ''' Only CreateInvoice is handled; other modes leave FLAG False, show no dialog and still return
+    ''' Only CreateInvoice is handled; other modes leave Defined False, show no dialog and still return
     ''' True.
     ''' </summary>
     Public Async Function ProcessTuitionApplicantAsync(TuitionApplicantViewModel As TuitionApplicantViewModel, ProcessAs As ProcessPupilActivityViewModel.ProcessAsEnum) As Task(Of Boolean)
         Dim ServerReply = Await TuitionApplicantViewModel.EnsureItemLoadedAsync
         Dim ViewModel As New ProcessPupilTuitionActivityViewModel(Me.RootViewModel, Me.ParentViewModel)
-        Dim FLAG As Boolean
+        Dim Defined As Boolean
         If ProcessAs = ProcessPupilActivityViewModel.ProcessAsEnum.CreateInvoice Then
             ServerReply = Await TuitionApplicantViewModel.EnsureItemLoadedAsync
             Dim VenueContactID_ContactName As String
@@ -98,10 +98,10 @@ Partial Public Class PupilActivityViewModelCollection
             ' from it.
             Await TuitionApplicantViewModel.EnsureActivityPlan_ActivityPlanLKLoadedAsync
             VenueContactID_ContactName = TuitionApplicantViewModel.VenueContactID_ContactName
-            FLAG = Await ViewModel.DefineForCreateInvoiceAsync(VenueContactID_ContactName, TuitionApplicantViewModel)
+            Defined = Await ViewModel.DefineForCreateInvoiceAsync(VenueContactID_ContactName, TuitionApplicantViewModel)
         End If
 
-        If FLAG = True Then
+        If Defined = True Then
             Dim View = Bootstrapper.Resolve(Of IViewLoader).GetDialogView("ucProcessTuitionApplicant", ViewModel)
             Dim DialogViewModel As New DisplayPanelViewModel With {
             .View = View,
