@@ -374,10 +374,10 @@ Public Class LKGroupEquipmentOrderViewModel
     Public ReadOnly Property Qty As Integer Implements ILKGroupEquipmentOrderViewModel.Qty
         Get
             If Bootstrapper.IsDesignMode Then
-                Return (CType(1, Integer))
+                Return 1
             End If
             If Me.LKGroupEquipmentOrderModel Is Nothing Then
-                Return (CType(1, Integer))
+                Return 1
             End If
             Return (Me.LKGroupEquipmentOrderModel.Qty)
         End Get

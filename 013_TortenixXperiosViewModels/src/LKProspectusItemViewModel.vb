@@ -463,7 +463,7 @@ Public Class [LKProspectusItemViewModel]
 	Public ReadOnly Property FromSchoolYear As Integer Implements ILKProspectusItemViewModel.FromSchoolYear
 		Get
 			If IsDesignMode OrElse LKProspectusItemModel Is Nothing Then
-				Return CInt(1)
+				Return 1
 			Else
 				Return LKProspectusItemModel.FromSchoolYear
 			End If
@@ -502,7 +502,7 @@ Public Class [LKProspectusItemViewModel]
 	Public ReadOnly Property ToSchoolYear As Integer Implements ILKProspectusItemViewModel.ToSchoolYear
 		Get
 			If IsDesignMode OrElse LKProspectusItemModel Is Nothing Then
-				Return CInt(1)
+				Return 1
 			Else
 				Return LKProspectusItemModel.ToSchoolYear
 			End If
@@ -981,7 +981,7 @@ Public Class [LKProspectusItemViewModel]
 	Public ReadOnly Property MinimumFrequencyUnit As Int32 Implements ILKProspectusItemViewModel.MinimumFrequencyUnit
 		Get
 			If IsDesignMode OrElse LKProspectusItemModel Is Nothing Then
-				Return CInt(1)
+				Return 1
 			Else
 				Return LKProspectusItemModel.MinimumFrequencyUnit
 			End If
@@ -1023,7 +1023,7 @@ Public Class [LKProspectusItemViewModel]
 	Public ReadOnly Property MaximumFrequencyUnit As Int32 Implements ILKProspectusItemViewModel.MaximumFrequencyUnit
 		Get
 			If IsDesignMode OrElse LKProspectusItemModel Is Nothing Then
-				Return CInt(1)
+				Return 1
 			Else
 				Return LKProspectusItemModel.MaximumFrequencyUnit
 			End If
@@ -1172,7 +1172,7 @@ Public Class [LKProspectusItemViewModel]
 	Public ReadOnly Property Term1Sessions As Int32 Implements ILKProspectusItemViewModel.Term1Sessions
 		Get
 			If IsDesignMode OrElse LKProspectusItemModel Is Nothing Then
-				Return CInt(1)
+				Return 1
 			Else
 				Return LKProspectusItemModel.Term1Sessions
 			End If
@@ -1211,7 +1211,7 @@ Public Class [LKProspectusItemViewModel]
 	Public ReadOnly Property Term2Sessions As Int32 Implements ILKProspectusItemViewModel.Term2Sessions
 		Get
 			If IsDesignMode OrElse LKProspectusItemModel Is Nothing Then
-				Return CInt(1)
+				Return 1
 			Else
 				Return LKProspectusItemModel.Term2Sessions
 			End If
@@ -1248,7 +1248,7 @@ Public Class [LKProspectusItemViewModel]
 	Public ReadOnly Property Term3Sessions As Int32 Implements ILKProspectusItemViewModel.Term3Sessions
 		Get
 			If IsDesignMode OrElse LKProspectusItemModel Is Nothing Then
-				Return CInt(1)
+				Return 1
 			Else
 				Return LKProspectusItemModel.Term3Sessions
 			End If
@@ -1285,7 +1285,7 @@ Public Class [LKProspectusItemViewModel]
 	Public ReadOnly Property Term4Sessions As Int32 Implements ILKProspectusItemViewModel.Term4Sessions
 		Get
 			If IsDesignMode OrElse LKProspectusItemModel Is Nothing Then
-				Return CInt(1)
+				Return 1
 			Else
 				Return LKProspectusItemModel.Term4Sessions
 			End If
@@ -1322,7 +1322,7 @@ Public Class [LKProspectusItemViewModel]
 	Public ReadOnly Property Term5Sessions As Int32 Implements ILKProspectusItemViewModel.Term5Sessions
 		Get
 			If IsDesignMode OrElse LKProspectusItemModel Is Nothing Then
-				Return CInt(1)
+				Return 1
 			Else
 				Return LKProspectusItemModel.Term5Sessions
 			End If
@@ -1359,7 +1359,7 @@ Public Class [LKProspectusItemViewModel]
 	Public ReadOnly Property Term6Sessions As Int32 Implements ILKProspectusItemViewModel.Term6Sessions
 		Get
 			If IsDesignMode OrElse LKProspectusItemModel Is Nothing Then
-				Return CInt(1)
+				Return 1
 			Else
 				Return LKProspectusItemModel.Term6Sessions
 			End If

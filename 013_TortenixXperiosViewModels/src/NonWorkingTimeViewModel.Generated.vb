@@ -272,7 +272,7 @@ Partial Public Class NonWorkingTimeViewModel
         Get
             If Bootstrapper.IsDesignMode Then
                 ' The design-mode code "N" is shown as "None" by the _Formatted property.
-                Return CType("N", String)
+                Return "N"
             Else
                 Return Me.ServiceType_ServiceTypeLK?.MultiActivityDiscountType
             End If
@@ -668,7 +668,7 @@ Partial Public Class NonWorkingTimeViewModel
             If Bootstrapper.IsDesignMode Then
                 ' The placeholder 1 is non-zero, so the field stays visible under the Edit rule
                 ' while designing.
-                Return CType(1, Integer)
+                Return 1
             Else
                 Return Me.ServiceType_ServiceTypeLK?.MultiActivityDiscountMaxNo
             End If
@@ -1283,7 +1283,7 @@ Partial Public Class NonWorkingTimeViewModel
             If Bootstrapper.IsDesignMode Then
                 ' The placeholder text is non-empty, so the Edit rule keeps the field visible in
                 ' design mode.
-                Return CType("(AssignmentInfo Value)", String)
+                Return "(AssignmentInfo Value)"
             Else
                 ' This gives Nothing when no service type is linked, and the Edit rule hides
                 ' Nothing.
@@ -1379,7 +1379,7 @@ Partial Public Class NonWorkingTimeViewModel
     Public ReadOnly Property ServiceType_ApplicationText() As String
         Get
             If Bootstrapper.IsDesignMode Then
-                Return CType("(ApplicationText Value)", String)
+                Return "(ApplicationText Value)"
             Else
                 Return Me.ServiceType_ServiceTypeLK?.ApplicationText
             End If
@@ -1472,7 +1472,7 @@ Partial Public Class NonWorkingTimeViewModel
     Public ReadOnly Property ServiceType_AcceptedText() As String
         Get
             If Bootstrapper.IsDesignMode Then
-                Return CType("(AcceptedText Value)", String)
+                Return "(AcceptedText Value)"
             Else
                 Return Me.ServiceType_ServiceTypeLK?.AcceptedText
             End If
@@ -1565,7 +1565,7 @@ Partial Public Class NonWorkingTimeViewModel
     Public ReadOnly Property ServiceType_OfferAcceptanceInfo() As String
         Get
             If Bootstrapper.IsDesignMode Then
-                Return CType("(OfferAcceptanceInfo Value)", String)
+                Return "(OfferAcceptanceInfo Value)"
             Else
                 Return Me.ServiceType_ServiceTypeLK?.OfferAcceptanceInfo
             End If
@@ -1658,7 +1658,7 @@ Partial Public Class NonWorkingTimeViewModel
     Public ReadOnly Property ServiceType_WithdrawalEmailText() As String
         Get
             If Bootstrapper.IsDesignMode Then
-                Return CType("(WithdrawalEmailText Value)", String)
+                Return "(WithdrawalEmailText Value)"
             Else
                 Return Me.ServiceType_ServiceTypeLK?.WithdrawalEmailText
             End If

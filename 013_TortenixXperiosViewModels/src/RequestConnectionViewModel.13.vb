@@ -126,7 +126,7 @@ Public ReadOnly Property HireRemission_RemissionValue As Single
 Public ReadOnly Property HireRemission_AvailableOnline As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then
-                Return CType(False, Boolean)
+                Return False
             Else
                 ' With no remission loaded this reads False, the same as a remission that is not
                 ' available online.
@@ -184,7 +184,7 @@ Public ReadOnly Property HireRemission_AvailableOnline As Boolean
 Public ReadOnly Property HireRemission_AvailableForSchoolsPortal As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then
-                Return CType(False, Boolean)
+                Return False
             Else
                 ' With no remission loaded this reads False, the same as a remission not offered
                 ' on the schools portal.
@@ -239,7 +239,7 @@ Public ReadOnly Property HireRemission_AvailableForSchoolsPortal As Boolean
 Public ReadOnly Property HireRemission_RequestEvidence As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then
-                Return CType(False, Boolean)
+                Return False
             Else
                 ' With no remission loaded this reads False, the same as a remission that does not
                 ' request evidence.
@@ -349,7 +349,7 @@ Public ReadOnly Property HireRemission_ServiceTypeCategoryGroup As Integer
             If Bootstrapper.IsDesignMode = True Then
                 ' The design placeholder 1 has only the Centre Tuition bit set, so the formatted
                 ' text reads "Centre Tuition" in the designer.
-                Return CType(1, Integer)
+                Return 1
             Else
                 ' With no remission loaded this reads 0, which formats as an empty string and is
                 ' hidden in List mode.
@@ -962,7 +962,7 @@ Public ReadOnly Property HireRemission_ToSchoolYear As Byte
 Public ReadOnly Property ResourceGroup_ResourceGroupDsc As String
         Get
             If Bootstrapper.IsDesignMode = True Then
-                Return CType("(ResourceGroupDsc Value)", String)
+                Return "(ResourceGroupDsc Value)"
             Else
                 ' With no resource group loaded this returns Nothing, not an empty string. Callers
                 ' that concatenate or measure it must allow for that.
@@ -1235,7 +1235,7 @@ Public ReadOnly Property ResourceGroup_ActivityRate As Guid?
 Public ReadOnly Property ResourceGroup_OfferForHire As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then
-                Return CType(False, Boolean)
+                Return False
             Else
                 ' With no resource group loaded this reads False, the same as a group not offered
                 ' for hire.

@@ -1412,7 +1412,7 @@ Public Class Resource_SelectByTeacherIDViewModel
         Get
             If (Bootstrapper.IsDesignMode) Then
                 ' Fixed sample status shown only in the designer.
-                Return CType(1, Integer)
+                Return 1
             ElseIf (ItemModel IsNot Nothing) Then
                 Return ItemModel.ResourceStatus
             Else
