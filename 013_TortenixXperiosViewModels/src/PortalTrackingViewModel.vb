@@ -642,10 +642,10 @@ Public Class PortalTrackingViewModel
         Set(value As Boolean)
             Dim OldValue As Boolean = Me.SchoolbleID.HasValue
             If Not value Then
-                SchoolbleID = CType(Nothing, Nullable(Of Guid))
+                SchoolbleID = Nothing
             Else
                 ' Ticking keeps the stored link; only an empty box stays empty.
-                If Not Me.SchoolbleID.HasValue Then SchoolbleID = CType(Nothing, Nullable(Of Guid))
+                If Not Me.SchoolbleID.HasValue Then SchoolbleID = Nothing
             End If
             RaisePropertyChanged("SchoolbleID_IsChecked")
             RaisePropertyChanged("SchoolbleID_Visible")
