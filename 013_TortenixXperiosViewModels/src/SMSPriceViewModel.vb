@@ -120,7 +120,7 @@ Public Class SMSPriceViewModel
             If Bootstrapper.IsDesignMode = True Then
                 ' The design sample is 1, while the runtime fallback with neither a model nor
                 ' a lookup is 0.
-                Return CType(1, Integer)
+                Return 1
             Else
                 If ItemModel Is Nothing = False Then
                     Return ItemModel.NoOfTexts
@@ -128,7 +128,7 @@ Public Class SMSPriceViewModel
                     If LKSMSPriceViewModel Is Nothing = False Then
                         Return LKSMSPriceViewModel.GetValue(Of Integer)("NoOfTexts")
                     Else
-                        Return CType(0, Integer)
+                        Return 0
                     End If
                 End If
             End If

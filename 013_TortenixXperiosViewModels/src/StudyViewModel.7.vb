@@ -320,7 +320,7 @@ Partial Public Class StudyViewModel
     Public ReadOnly Property ServiceType_Area() As Guid?
         Get
             If Bootstrapper.IsDesignMode Then
-                Return New System.Guid(CType("00000000-0000-0000-0000-000000000000", String))
+                Return New System.Guid("00000000-0000-0000-0000-000000000000")
             Else
                 ' Nothing when no service type is selected. ServiceType_Area_Visible relies on
                 ' this to hide the field in ViewMode.

@@ -331,7 +331,7 @@ Public Property ContractSigningFrequency As String
     <VSEditor("", "NeedsSigning")>
 Public Property NeedsSigning As Integer?
         Get
-            If Bootstrapper.IsDesignMode Then Return CInt(1)
+            If Bootstrapper.IsDesignMode Then Return 1
             ' Unlike the non-nullable fields, a row without a model reads as no value here, not as
             ' 0.
             If ItemModel Is Nothing Then Return Nothing
@@ -414,7 +414,7 @@ Public Property NeedsSigning As Integer?
     <VSEditor("tblTeachingContract", "NoOfWeeks")>
 Public Property NoOfWeeks As Integer
         Get
-            If Bootstrapper.IsDesignMode Then Return CInt(1)
+            If Bootstrapper.IsDesignMode Then Return 1
             If ItemModel Is Nothing Then Return Nothing
             Return ItemModel.NoOfWeeks
         End Get
@@ -470,7 +470,7 @@ Public Property NoOfWeeks As Integer
     <VSEditor("tblTeachingContract", "ProgrammedHours")>
 Public Property ProgrammedHours As Integer
         Get
-            If Bootstrapper.IsDesignMode Then Return CInt(1)
+            If Bootstrapper.IsDesignMode Then Return 1
             If ItemModel Is Nothing Then Return Nothing
             Return ItemModel.ProgrammedHours
         End Get
@@ -683,7 +683,7 @@ Public Property TeachingContract As Guid
     <VSEditor("tblTeachingContract", "UnprogrammedHours")>
 Public Property UnprogrammedHours As Integer
         Get
-            If Bootstrapper.IsDesignMode Then Return CInt(1)
+            If Bootstrapper.IsDesignMode Then Return 1
             If ItemModel Is Nothing Then Return Nothing
             Return ItemModel.UnprogrammedHours
         End Get

@@ -508,7 +508,7 @@ Partial Public Class TeacherViewModel
                                  TeacherContractViewModelCollection IsNot Nothing AndAlso
                                  TeacherContractViewModelCollection.CurrentListViewModel IsNot Nothing AndAlso
                                  TeacherContractViewModelCollection.CurrentListViewModel.TeachingContract_ContractBasis <> ContractBasisEnum.Hours Then
-                                Return CBool(True)
+                                Return True
                             End If
                         Case "DeletePayScale"
                             ShowToolBarTool = False
@@ -518,7 +518,7 @@ Partial Public Class TeacherViewModel
                                  TeacherContractViewModelCollection.CurrentListViewModel.TeachingContract_ContractBasis <> ContractBasisEnum.Hours AndAlso
                                  TeacherContractViewModelCollection.CurrentListViewModel.TeacherPayScaleViewModelCollection IsNot Nothing AndAlso
                                  TeacherContractViewModelCollection.CurrentListViewModel.TeacherPayScaleViewModelCollection.CurrentListViewModel IsNot Nothing Then
-                                Return CBool(True)
+                                Return True
                             End If
                         Case "ViewActivityReport"
                             Return CBool(ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode)

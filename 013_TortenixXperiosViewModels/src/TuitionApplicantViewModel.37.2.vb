@@ -244,11 +244,11 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_MultiActivityDiscountMaxNo As Integer
         Get
             If Bootstrapper.IsDesignMode Then
-                Return CType(1, Integer)
+                Return 1
             Else
                 Dim value As LKServiceTypeViewModel = Me.ServiceType_ServiceTypeLK
                 If value Is Nothing Then
-                    Return CType(0, Integer)
+                    Return 0
                 Else
                     Return value.MultiActivityDiscountMaxNo
                 End If
@@ -711,7 +711,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode Then
                 ' Design mode returns a placeholder text, so Auto visibility shows the field
                 ' in the designer.
-                Return CType("(AssignmentInfo Value)", String)
+                Return "(AssignmentInfo Value)"
             Else
                 Dim value As LKServiceTypeViewModel = Me.ServiceType_ServiceTypeLK
                 If value Is Nothing Then
@@ -769,7 +769,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_ApplicationText As String
         Get
             If Bootstrapper.IsDesignMode Then
-                Return CType("(ApplicationText Value)", String)
+                Return "(ApplicationText Value)"
             Else
                 Dim value As LKServiceTypeViewModel = Me.ServiceType_ServiceTypeLK
                 If value Is Nothing Then
@@ -824,7 +824,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_AcceptedText As String
         Get
             If Bootstrapper.IsDesignMode Then
-                Return CType("(AcceptedText Value)", String)
+                Return "(AcceptedText Value)"
             Else
                 Dim value As LKServiceTypeViewModel = Me.ServiceType_ServiceTypeLK
                 If value Is Nothing Then
@@ -880,7 +880,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_OfferAcceptanceInfo As String
         Get
             If Bootstrapper.IsDesignMode Then
-                Return CType("(OfferAcceptanceInfo Value)", String)
+                Return "(OfferAcceptanceInfo Value)"
             Else
                 Dim value As LKServiceTypeViewModel = Me.ServiceType_ServiceTypeLK
                 If value Is Nothing Then
@@ -936,7 +936,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_WithdrawalEmailText As String
         Get
             If Bootstrapper.IsDesignMode Then
-                Return CType("(WithdrawalEmailText Value)", String)
+                Return "(WithdrawalEmailText Value)"
             Else
                 Dim value As LKServiceTypeViewModel = Me.ServiceType_ServiceTypeLK
                 If value Is Nothing Then
@@ -991,7 +991,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_WithdrawalRequestText As String
         Get
             If Bootstrapper.IsDesignMode Then
-                Return CType("(WithdrawalRequestText Value)", String)
+                Return "(WithdrawalRequestText Value)"
             Else
                 Dim value As LKServiceTypeViewModel = Me.ServiceType_ServiceTypeLK
                 If value Is Nothing Then

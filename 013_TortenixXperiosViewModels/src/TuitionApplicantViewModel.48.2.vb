@@ -393,7 +393,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             ' At design time a fixed text is returned and the lookup is not read.
             If Bootstrapper.IsDesignMode Then
-                Return CStr("(Notes Value)")
+                Return "(Notes Value)"
             Else
                 Return Me.TransferedFrom_TuitionApplicantLK?.Notes
             End If
@@ -442,7 +442,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property TransferedFrom_HireRequired As Boolean
         Get
             If Bootstrapper.IsDesignMode Then
-                Return CBool(False)
+                Return False
             Else
                 ' The result is a plain Boolean, so this property has no absent state for a
                 ' visibility check to test.
@@ -534,7 +534,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property TransferedFrom_CurrentLevel As String
         Get
             If Bootstrapper.IsDesignMode Then
-                Return CStr("(CurrentLevel Value)")
+                Return "(CurrentLevel Value)"
             Else
                 Return Me.TransferedFrom_TuitionApplicantLK?.CurrentLevel
             End If

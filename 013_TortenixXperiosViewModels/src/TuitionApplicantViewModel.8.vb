@@ -162,7 +162,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblActivity", "ActivityDsc", MaxLength:=100)>
     Public ReadOnly Property Activity_ActivityDsc As String
         Get
-            If Bootstrapper.IsDesignMode Then Return CType("(ActivityDsc Value)", String)
+            If Bootstrapper.IsDesignMode Then Return "(ActivityDsc Value)"
             ' This is Nothing when the activity lookup is not loaded.
             Return Activity_ActivityLK?.ActivityDsc
         End Get
@@ -361,7 +361,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblActivityGroup", "ActivityGroupDsc", MaxLength:=30)>
     Public ReadOnly Property Activity_ActivityGroupDsc As String
         Get
-            If Bootstrapper.IsDesignMode Then Return CType("(ActivityGroupDsc Value)", String)
+            If Bootstrapper.IsDesignMode Then Return "(ActivityGroupDsc Value)"
             Return Activity_ActivityLK?.ActivityGroupDsc
         End Get
     End Property
@@ -397,7 +397,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblTeacherActivityType", "TeacherActivityTypeDsc", MaxLength:=100)>
     Public ReadOnly Property Activity_TeacherActivityTypeDsc As String
         Get
-            If Bootstrapper.IsDesignMode Then Return CType("(TeacherActivityTypeDsc Value)", String)
+            If Bootstrapper.IsDesignMode Then Return "(TeacherActivityTypeDsc Value)"
             Return Activity_ActivityLK?.TeacherActivityTypeDsc
         End Get
     End Property
@@ -483,7 +483,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblActivityPlan", "ActivityPlanDsc", MaxLength:=100)>
     Public ReadOnly Property ActivityPlan_ActivityPlanDsc As String
         Get
-            If Bootstrapper.IsDesignMode Then Return CType("(ActivityPlanDsc Value)", String)
+            If Bootstrapper.IsDesignMode Then Return "(ActivityPlanDsc Value)"
             Return ActivityPlan_ActivityPlanLK?.ActivityPlanDsc
         End Get
     End Property

@@ -834,7 +834,7 @@ Public Class TuitionApplicant_SelectPupilsByActivityPlanYearViewModel
     <VSEditor("tblPupil", "SchoolYearOffset")>
     Public Property SchoolYearOffset As Integer?
         Get
-            If Bootstrapper.IsDesignMode Then Return CInt(1)
+            If Bootstrapper.IsDesignMode Then Return 1
             If ItemModel IsNot Nothing Then
                 ' This returns Nothing when there is no model or when the offset is unset. Zero is
                 ' a real value and is returned as 0.

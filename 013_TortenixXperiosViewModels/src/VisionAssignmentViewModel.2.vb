@@ -257,7 +257,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
     <VSEditor("tblVisionAssignment", "PartnerResponseNote", MaxLength := 255)> Public Overridable Property PartnerResponseNote As String
         Get
-            If Bootstrapper.IsDesignMode Then Return CType("(PartnerResponseNote Value)", String)
+            If Bootstrapper.IsDesignMode Then Return "(PartnerResponseNote Value)"
             If Me.ItemModel IsNot Nothing Then Return ItemModel.PartnerResponseNote
             If Me.LKVisionAssignmentViewModel IsNot Nothing Then Return Me.LKVisionAssignmentViewModel.GetValue(Of String)("PartnerResponseNote")
             Return Nothing
@@ -683,7 +683,7 @@ Partial Public Class VisionAssignmentViewModel
 
     <VSEditor("tblTeacher", "PayReference", MaxLength := 20)> Public ReadOnly Property TeacherID_PayReference As String
         Get
-            If Bootstrapper.IsDesignMode Then Return CType("(PayReference Value)", String)
+            If Bootstrapper.IsDesignMode Then Return "(PayReference Value)"
             Dim LKViewModel = Me.TeacherID_TeacherLK
             If LKViewModel Is Nothing Then Return Nothing
             Return LKViewModel.PayReference
