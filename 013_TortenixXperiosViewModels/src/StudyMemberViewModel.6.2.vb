@@ -58,7 +58,7 @@ Partial Public Class StudyMemberViewModel
             Dim result As Boolean
             ' The cast only picks which declaration is bound. An Overridable member still
             ' dispatches to its override. Hide and Show win over the value-based Auto rule.
-            Select Case CType(Me, PupilActivityViewModel).UserCodeCheckVisibility("AuditionApplicant_VATCode")
+            Select Case Me.UserCodeCheckVisibility("AuditionApplicant_VATCode")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     result = False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -131,7 +131,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property AuditionApplicant_VATRate_Visible As Boolean
         Get
             Dim result As Boolean
-            Select Case CType(Me, PupilActivityViewModel).UserCodeCheckVisibility("AuditionApplicant_VATRate")
+            Select Case Me.UserCodeCheckVisibility("AuditionApplicant_VATRate")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     result = False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -202,7 +202,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property AuditionApplicant_GoodsValue_Visible As Boolean
         Get
             Dim result As Boolean
-            Select Case CType(Me, PupilActivityViewModel).UserCodeCheckVisibility("AuditionApplicant_GoodsValue")
+            Select Case Me.UserCodeCheckVisibility("AuditionApplicant_GoodsValue")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     result = False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -269,7 +269,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property AuditionApplicant_VATValue_Visible As Boolean
         Get
             Dim result As Boolean
-            Select Case CType(Me, PupilActivityViewModel).UserCodeCheckVisibility("AuditionApplicant_VATValue")
+            Select Case Me.UserCodeCheckVisibility("AuditionApplicant_VATValue")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     result = False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -324,7 +324,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property AuditionApplicant_InterestSource_Visible As Boolean
         Get
             Dim result As Boolean
-            Select Case CType(Me, PupilActivityViewModel).UserCodeCheckVisibility("AuditionApplicant_InterestSource")
+            Select Case Me.UserCodeCheckVisibility("AuditionApplicant_InterestSource")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     result = False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -378,7 +378,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property AuditionApplicant_AdditionalInformationForm_Visible As Boolean
         Get
             Dim result As Boolean
-            Select Case CType(Me, PupilActivityViewModel).UserCodeCheckVisibility("AuditionApplicant_AdditionalInformationForm")
+            Select Case Me.UserCodeCheckVisibility("AuditionApplicant_AdditionalInformationForm")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     result = False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -452,7 +452,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property AuditionApplicant_LeaveRequestDate_Visible As Boolean
         Get
             Dim result As Boolean
-            Select Case CType(Me, PupilActivityViewModel).UserCodeCheckVisibility("AuditionApplicant_LeaveRequestDate")
+            Select Case Me.UserCodeCheckVisibility("AuditionApplicant_LeaveRequestDate")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     result = False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -513,7 +513,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property AuditionApplicant_LeaveRequestInfo_Visible As Boolean
         Get
             Dim result As Boolean
-            Select Case CType(Me, PupilActivityViewModel).UserCodeCheckVisibility("AuditionApplicant_LeaveRequestInfo")
+            Select Case Me.UserCodeCheckVisibility("AuditionApplicant_LeaveRequestInfo")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     result = False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -568,7 +568,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property AuditionApplicant_LeaveReason_Visible As Boolean
         Get
             Dim result As Boolean
-            Select Case CType(Me, PupilActivityViewModel).UserCodeCheckVisibility("AuditionApplicant_LeaveReason")
+            Select Case Me.UserCodeCheckVisibility("AuditionApplicant_LeaveReason")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     result = False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -623,7 +623,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property AuditionApplicant_LeaveReasonInfo_Visible As Boolean
         Get
             Dim result As Boolean
-            Select Case CType(Me, PupilActivityViewModel).UserCodeCheckVisibility("AuditionApplicant_LeaveReasonInfo")
+            Select Case Me.UserCodeCheckVisibility("AuditionApplicant_LeaveReasonInfo")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     result = False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -692,7 +692,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property AuditionApplicant_FinishDate_Visible As Boolean
         Get
             Dim result As Boolean
-            Select Case CType(Me, PupilActivityViewModel).UserCodeCheckVisibility("AuditionApplicant_FinishDate")
+            Select Case Me.UserCodeCheckVisibility("AuditionApplicant_FinishDate")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     result = False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -761,7 +761,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property AuditionApplicant_ChangeRequestDate_Visible As Boolean
         Get
             Dim result As Boolean
-            Select Case CType(Me, PupilActivityViewModel).UserCodeCheckVisibility("AuditionApplicant_ChangeRequestDate")
+            Select Case Me.UserCodeCheckVisibility("AuditionApplicant_ChangeRequestDate")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     result = False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -819,7 +819,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property AuditionApplicant_ChangeRequestInfo_Visible As Boolean
         Get
             Dim result As Boolean
-            Select Case CType(Me, PupilActivityViewModel).UserCodeCheckVisibility("AuditionApplicant_ChangeRequestInfo")
+            Select Case Me.UserCodeCheckVisibility("AuditionApplicant_ChangeRequestInfo")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     result = False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -878,7 +878,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property AuditionApplicant_Reason_Visible As Boolean
         Get
             Dim result As Boolean
-            Select Case CType(Me, PupilActivityViewModel).UserCodeCheckVisibility("AuditionApplicant_Reason")
+            Select Case Me.UserCodeCheckVisibility("AuditionApplicant_Reason")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     result = False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -937,7 +937,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property AuditionApplicant_Experience_Visible As Boolean
         Get
             Dim result As Boolean
-            Select Case CType(Me, PupilActivityViewModel).UserCodeCheckVisibility("AuditionApplicant_Experience")
+            Select Case Me.UserCodeCheckVisibility("AuditionApplicant_Experience")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     result = False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show

@@ -945,7 +945,7 @@ Partial Public Class StudyViewModel
         Me.StudyMemberViewModelCollection = New PupilActivityViewModelCollection(Me, Me, True) With {.ShowActivityDscInGrid = False, .ShowActivityTypeInGrid = False, .ShowFinanceInGrid = True, .ShowPupilDetailsInGrid = True, .ShowPupil = True, .ShowDebtor = True}
         ' The ledger constructor takes IUpdateableViewModel, so this view model is cast to that
         ' interface for both owner arguments.
-        Me.ContactLedgerViewModelCollection = New ContactLedgerViewModelCollection(CType(Me, IUpdateableViewModel), CType(Me, IUpdateableViewModel), False)
+        Me.ContactLedgerViewModelCollection = New ContactLedgerViewModelCollection(Me, Me, False)
         Me.ContactActivityViewModelCollection = New ContactActivityViewModelCollection(Me, Me, False)
         Me.DiaryViewModelCollection = New DiaryViewModelCollection(Me, Me, False)
 
