@@ -446,7 +446,7 @@ Partial Public Class TuitionApplicantViewModel
             Else
                 ' The result is a plain Boolean, so this property has no absent state for a
                 ' visibility check to test.
-                Return CBool(If(Me.TransferedFrom_TuitionApplicantLK?.HireRequired, False))
+                Return If(Me.TransferedFrom_TuitionApplicantLK?.HireRequired, False)
             End If
         End Get
     End Property
@@ -586,7 +586,7 @@ Partial Public Class TuitionApplicantViewModel
             Else
                 ' The result is a non-nullable Guid. Unlike the Guid? properties, this one cannot
                 ' report an absent activity.
-                Return CType(If(Me.TransferedFrom_TuitionApplicantLK?.Activity, Guid.Empty), Guid)
+                Return If(Me.TransferedFrom_TuitionApplicantLK?.Activity, Guid.Empty)
             End If
         End Get
     End Property
