@@ -64,7 +64,7 @@ Partial Public Class SLAHistoryViewModel
             ' ActivityPlan_ActivityPlanLK keeps its previous value.
             Dim replyContext As ServerLKModelReplyContext(Of LKActivityPlanModel) = Await (New ActivityPlanProxy(UseMaster, False)).ActivityPlanLookupItemAsync(Me.ActivityPlan)
             If replyContext.Success Then
-                Me.ActivityPlan_ActivityPlanLK = New LKActivityPlanViewModel() With {.LKActivityPlanModel = CType(replyContext.Model, LKActivityPlanModel)}
+                Me.ActivityPlan_ActivityPlanLK = New LKActivityPlanViewModel() With {.LKActivityPlanModel = replyContext.Model}
             End If
         End If
     End Function
@@ -75,7 +75,7 @@ Partial Public Class SLAHistoryViewModel
             ' On a failed reply, HireID_HireLK keeps its previous value.
             Dim replyContext As ServerLKModelReplyContext(Of LKHireModel) = Await (New HireProxy(UseMaster, False)).HireLookupItemAsync(Me.HireID)
             If replyContext.Success Then
-                Me.HireID_HireLK = New LKHireViewModel() With {.LKHireModel = CType(replyContext.Model, LKHireModel)}
+                Me.HireID_HireLK = New LKHireViewModel() With {.LKHireModel = replyContext.Model}
             End If
         End If
     End Function
