@@ -123,7 +123,7 @@ Partial Public Class SignupRequestViewModelCollection
                 ' A dependency view model reads the list from its parent by property name, so the
                 ' parent must expose a property named exactly "InterestSourceLK". A value set on
                 ' this object is only returned once IsDependancyViewModel is False.
-                Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKInterestSourceViewModel))("InterestSourceLK")
+                Return ParentViewModel.GetValue(Of List(Of LKInterestSourceViewModel))("InterestSourceLK")
             Else
                 Return m_InterestSourceLK
             End If
@@ -142,7 +142,7 @@ Partial Public Class SignupRequestViewModelCollection
             If IsDependancyViewModel Then
                 ' Same name-based lookup on the parent. Otherwise the full list is filtered by the
                 ' "InterestSource" rules each time the property is read.
-                Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKInterestSourceViewModel))("AvailableInterestSourceLK")
+                Return ParentViewModel.GetValue(Of List(Of LKInterestSourceViewModel))("AvailableInterestSourceLK")
             Else
                 Return FilterLookup(Of LKInterestSourceViewModel)("InterestSource", InterestSourceLK)
             End If
@@ -161,7 +161,7 @@ Partial Public Class SignupRequestViewModelCollection
             If IsDependancyViewModel Then
                 ' A dependency view model takes this list from the parent's "SignupOptionLK"
                 ' property. The setter's value is ignored by the getter in that case.
-                Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKSignupOptionViewModel))("SignupOptionLK")
+                Return ParentViewModel.GetValue(Of List(Of LKSignupOptionViewModel))("SignupOptionLK")
             Else
                 Return m_SignupOptionLK
             End If
@@ -180,7 +180,7 @@ Partial Public Class SignupRequestViewModelCollection
             If IsDependancyViewModel Then
                 ' Read from the parent's "AvailableSignupOptionLK" when dependent. Otherwise the
                 ' list is filtered afresh on each read.
-                Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKSignupOptionViewModel))("AvailableSignupOptionLK")
+                Return ParentViewModel.GetValue(Of List(Of LKSignupOptionViewModel))("AvailableSignupOptionLK")
             Else
                 Return FilterLookup(Of LKSignupOptionViewModel)("SignupOption", SignupOptionLK)
             End If

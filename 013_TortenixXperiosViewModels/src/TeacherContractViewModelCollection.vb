@@ -87,7 +87,7 @@ Public Class TeacherContractViewModelCollection
         Get
             ' In dependency mode each lookup getter reads the parent's value under the same
             ' name through GetValue, and the value stored by the setter is ignored.
-            If IsDependancyViewModel Then Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKAcademicYearViewModel))("AcademicYearLK")
+            If IsDependancyViewModel Then Return ParentViewModel.GetValue(Of List(Of LKAcademicYearViewModel))("AcademicYearLK")
             Return m_AcademicYearLK
         End Get
         Set(value As List(Of LKAcademicYearViewModel))
@@ -96,7 +96,7 @@ Public Class TeacherContractViewModelCollection
     End Property
     Public ReadOnly Property AvailableAcademicYearLK As List(Of LKAcademicYearViewModel)
         Get
-            If IsDependancyViewModel Then Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKAcademicYearViewModel))("AvailableAcademicYearLK")
+            If IsDependancyViewModel Then Return ParentViewModel.GetValue(Of List(Of LKAcademicYearViewModel))("AvailableAcademicYearLK")
 
             Return FilterLookup("AcademicYear", AcademicYearLK)
         End Get
@@ -105,7 +105,7 @@ Public Class TeacherContractViewModelCollection
     Private m_AcademicYearTermLK As List(Of LKAcademicYearTermViewModel)
     Public Property AcademicYearTermLK As List(Of LKAcademicYearTermViewModel)
         Get
-            If IsDependancyViewModel Then Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKAcademicYearTermViewModel))("AcademicYearTermLK")
+            If IsDependancyViewModel Then Return ParentViewModel.GetValue(Of List(Of LKAcademicYearTermViewModel))("AcademicYearTermLK")
             Return m_AcademicYearTermLK
         End Get
         Set(value As List(Of LKAcademicYearTermViewModel))
@@ -114,7 +114,7 @@ Public Class TeacherContractViewModelCollection
     End Property
     Public ReadOnly Property AvailableAcademicYearTermLK As List(Of LKAcademicYearTermViewModel)
         Get
-            If IsDependancyViewModel Then Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKAcademicYearTermViewModel))("AvailableAcademicYearTermLK")
+            If IsDependancyViewModel Then Return ParentViewModel.GetValue(Of List(Of LKAcademicYearTermViewModel))("AvailableAcademicYearTermLK")
 
             Return FilterLookup("AcademicYearTerm", AcademicYearTermLK)
         End Get
@@ -123,7 +123,7 @@ Public Class TeacherContractViewModelCollection
     Private m_PayScaleLK As List(Of LKPayScaleViewModel)
     Public Property PayScaleLK As List(Of LKPayScaleViewModel)
         Get
-            If IsDependancyViewModel Then Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKPayScaleViewModel))("PayScaleLK")
+            If IsDependancyViewModel Then Return ParentViewModel.GetValue(Of List(Of LKPayScaleViewModel))("PayScaleLK")
             Return m_PayScaleLK
         End Get
         Set(value As List(Of LKPayScaleViewModel))
@@ -132,7 +132,7 @@ Public Class TeacherContractViewModelCollection
     End Property
     Public ReadOnly Property AvailablePayScaleLK As List(Of LKPayScaleViewModel)
         Get
-            If IsDependancyViewModel Then Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKPayScaleViewModel))("AvailablePayScaleLK")
+            If IsDependancyViewModel Then Return ParentViewModel.GetValue(Of List(Of LKPayScaleViewModel))("AvailablePayScaleLK")
 
             Return FilterLookup("PayScale", PayScaleLK)
         End Get
@@ -141,7 +141,7 @@ Public Class TeacherContractViewModelCollection
     Private m_TeachingContractLK As List(Of LKTeachingContractViewModel)
     Public Property TeachingContractLK As List(Of LKTeachingContractViewModel)
         Get
-            If IsDependancyViewModel Then Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKTeachingContractViewModel))("TeachingContractLK")
+            If IsDependancyViewModel Then Return ParentViewModel.GetValue(Of List(Of LKTeachingContractViewModel))("TeachingContractLK")
             Return m_TeachingContractLK
         End Get
         Set(value As List(Of LKTeachingContractViewModel))
@@ -150,7 +150,7 @@ Public Class TeacherContractViewModelCollection
     End Property
     Public ReadOnly Property AvailableTeachingContractLK As List(Of LKTeachingContractViewModel)
         Get
-            If IsDependancyViewModel Then Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKTeachingContractViewModel))("AvailableTeachingContractLK")
+            If IsDependancyViewModel Then Return ParentViewModel.GetValue(Of List(Of LKTeachingContractViewModel))("AvailableTeachingContractLK")
 
             Return FilterLookup("TeachingContract", TeachingContractLK)
         End Get

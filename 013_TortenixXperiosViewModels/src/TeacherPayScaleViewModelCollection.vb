@@ -27,7 +27,7 @@ Public Class TeacherPayScaleViewModelCollection
     Public Property PayScaleLK As List(Of LKPayScaleViewModel)
         Get
             If IsDependancyViewModel Then
-                Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKPayScaleViewModel))("PayScaleLK")
+                Return ParentViewModel.GetValue(Of List(Of LKPayScaleViewModel))("PayScaleLK")
             Else
                 Return m_PayScaleLK
             End If

@@ -136,7 +136,7 @@ Public Class TeacherQualificationViewModelCollection
                 ' In dependency mode the list comes from the parent, looked up by the property
                 ' name "TeacherLK". The parent must expose a property of that exact name. A value
                 ' stored through the setter is not returned while IsDependancyViewModel is True.
-                Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKTeacherViewModel))("TeacherLK")
+                Return ParentViewModel.GetValue(Of List(Of LKTeacherViewModel))("TeacherLK")
             Else
                 Return m_TeacherLK
             End If
@@ -151,7 +151,7 @@ Public Class TeacherQualificationViewModelCollection
             If IsDependancyViewModel Then
                 ' The parent must also expose "AvailableTeacherLK" under that exact name. No
                 ' filtering happens in this collection in dependency mode.
-                Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKTeacherViewModel))("AvailableTeacherLK")
+                Return ParentViewModel.GetValue(Of List(Of LKTeacherViewModel))("AvailableTeacherLK")
             Else
                 ' Outside dependency mode the filtered list is rebuilt from TeacherLK on every
                 ' read rather than cached. Before lookups load, TeacherLK may still be Nothing

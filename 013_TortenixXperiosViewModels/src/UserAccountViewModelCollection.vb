@@ -155,7 +155,7 @@ Public Class UserAccountViewModelCollection
             If IsDependancyViewModel Then
                 ' In dependency mode the parent supplies the list by property name, and any value
                 ' set on this property is not returned.
-                Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKUserViewModel))(NameOf(UserLK))
+                Return ParentViewModel.GetValue(Of List(Of LKUserViewModel))(NameOf(UserLK))
             Else
                 Return m_UserLK
             End If
@@ -168,7 +168,7 @@ Public Class UserAccountViewModelCollection
     Public ReadOnly Property AvailableUserLK As List(Of LKUserViewModel)
         Get
             If IsDependancyViewModel Then
-                Return DirectCast(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKUserViewModel))(NameOf(AvailableUserLK))
+                Return ParentViewModel.GetValue(Of List(Of LKUserViewModel))(NameOf(AvailableUserLK))
             Else
                 Return FilterLookup("User", UserLK)
             End If
