@@ -110,7 +110,7 @@ Partial Public Class StudyWB
 				Return False
 			End If
 
-			Dim st As LKServiceTypeModel = result.ModelList.FirstOrDefault(Function(ctx) ctx.ServiceTypeCategory = 9)
+			Dim st As LKServiceTypeModel = result.ModelList.FirstOrDefault(Function(ctx) ctx.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Study)
 
 			If st IsNot Nothing Then
 				Parent.StudyServiceType = st.ServiceType
@@ -120,7 +120,7 @@ Partial Public Class StudyWB
 				Me.ServiceTypeAdded = True
 				Me.ServiceTypeID = Guid.NewGuid
 				Parent.StudyServiceType = Me.ServiceTypeID
-				Dim stM As New ServiceTypeModel() With {.ServiceType = Me.ServiceTypeID, .ServiceTypeCategory = 9, .ServiceTypeDsc = XperiosLanguage.GetLanguageString("StudyST_Label", "Study Service Type"),
+				Dim stM As New ServiceTypeModel() With {.ServiceType = Me.ServiceTypeID, .ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Study, .ServiceTypeDsc = XperiosLanguage.GetLanguageString("StudyST_Label", "Study Service Type"),
 														.TermsAndConditions = "", .TermsAndConditionsURL = "",
 														.FromEmail = "support@vendor.example", .ReplyEmail = "support@vendor.example",
 														.EnquiryTelNo = "",
