@@ -9,15 +9,15 @@ Imports System.Net.Http
 Public Module TortenixHTTPClient
 
     Public Async Function DownloadFileAsync(URL As String, FileName As String) As Task
-        Dim h = New HttpClientHandler() With {.UseDefaultCredentials = True}
+        Dim handler = New HttpClientHandler() With {.UseDefaultCredentials = True}
         ' Set the proxy
         If Bootstrapper.PlatformHelper.TortenixConfigViewModel.ProxyHost = "bypass" Then
             ' Bypass the proxy - disable the system proxy
-            h.Proxy = Nothing
+            handler.Proxy = Nothing
         ElseIf Bootstrapper.PlatformHelper.TortenixConfigViewModel.ProxyHost <> "" Then
-            h.Proxy = New WebProxy("http://" & Bootstrapper.PlatformHelper.TortenixConfigViewModel.ProxyHost & ":" & Bootstrapper.PlatformHelper.TortenixConfigViewModel.ProxyPort)
+            handler.Proxy = New WebProxy("http://" & Bootstrapper.PlatformHelper.TortenixConfigViewModel.ProxyHost & ":" & Bootstrapper.PlatformHelper.TortenixConfigViewModel.ProxyPort)
         End If
-        Using httpClient As New HttpClient(h)
+        Using httpClient As New HttpClient(handler)
             Dim response = Await httpClient.GetAsync(URL)
             response.EnsureSuccessStatusCode()
             Using fileStream = New FileStream(FileName, FileMode.Create, FileAccess.Write, FileShare.None)
