@@ -104,10 +104,10 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Smart
                     If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
-                        ' CStr leaves a String as it is, and VB's = treats Nothing as equal to "".
-                        ' So this hides the field both when the earlier application's discount
-                        ' description is blank and when no earlier application is linked at all.
-                        If CStr(ProgressedFrom_DiscountDsc) = "" Then
+                        ' VB's = treats Nothing as equal to "", so this hides the field both when
+                        ' the earlier application's discount description is blank and when no
+                        ' earlier application is linked at all.
+                        If ProgressedFrom_DiscountDsc = "" Then
                             Return False
                         Else
                             Return True
@@ -209,9 +209,9 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Smart
                     If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
-                        ' CStr and VB string equality treat Nothing as "", so a missing earlier
+                        ' VB string equality treats Nothing as "", so a missing earlier
                         ' application hides the type in View mode just as a blank one does.
-                        If CStr(ProgressedFrom_SiblingDiscountType) = "" Then
+                        If ProgressedFrom_SiblingDiscountType = "" Then
                             Return False
                         Else
                             Return True
@@ -384,7 +384,7 @@ Partial Public Class TuitionApplicantViewModel
                     If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' Nothing and "" both count as unset here, so a missing earlier
                         ' application hides the field in View mode.
-                        If CStr(ProgressedFrom_MultiDiscountType) = "" Then
+                        If ProgressedFrom_MultiDiscountType = "" Then
                             Return False
                         Else
                             Return True
@@ -695,7 +695,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Smart
                     If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' A Nothing or blank narrative hides the field in View mode.
-                        If CStr(ProgressedFrom_Narrative) = "" Then
+                        If ProgressedFrom_Narrative = "" Then
                             Return False
                         Else
                             Return True
