@@ -95,7 +95,7 @@ Partial Public Class TaskItemViewModel
                 ' Captured before ChangePropertyValue so PropertyModified receives the value the
                 ' field held before this assignment.
                 Dim OrigValue As Guid? = Me.ItemModel.AssignedToContactID
-                If Me.ChangePropertyValue(Me.ItemModel.AssignedToContactID, DirectCast(value, Guid?), "AssignedToContactID") Then
+                If Me.ChangePropertyValue(Me.ItemModel.AssignedToContactID, value, "AssignedToContactID") Then
                     Me.RaisePropertyChanged("AssignedToContactID")
                     ' Visibility in View mode depends on whether the ID is null, so it must be
                     ' re-evaluated after a change.
@@ -224,7 +224,7 @@ Partial Public Class TaskItemViewModel
         Set(ByVal value As Guid?)
             If Me.ItemModel IsNot Nothing Then
                 Dim OrigValue As Guid? = Me.ItemModel.CompletedByContactID
-                If Me.ChangePropertyValue(Me.ItemModel.CompletedByContactID, DirectCast(value, Guid?), "CompletedByContactID") Then
+                If Me.ChangePropertyValue(Me.ItemModel.CompletedByContactID, value, "CompletedByContactID") Then
                     Me.RaisePropertyChanged("CompletedByContactID")
                     Me.RaisePropertyChanged("CompletedByContactID_Visible")
                     Me.RaisePropertyChanged("CompletedByContactID_CompletedByContactIDLK")
@@ -355,7 +355,7 @@ Partial Public Class TaskItemViewModel
         Set(ByVal value As Date?)
             If Me.ItemModel IsNot Nothing Then
                 Dim OrigValue As Date? = Me.ItemModel.CompletedDate
-                If Me.ChangePropertyValue(Me.ItemModel.CompletedDate, DirectCast(value, Date?), "CompletedDate") Then
+                If Me.ChangePropertyValue(Me.ItemModel.CompletedDate, value, "CompletedDate") Then
                     Me.RaisePropertyChanged("CompletedDate")
                     ' The formatted text and the View-mode visibility both derive from
                     ' CompletedDate, so they are refreshed with it.
@@ -468,7 +468,7 @@ Partial Public Class TaskItemViewModel
             If value IsNot Nothing Then
                 If Me.ItemModel IsNot Nothing Then
                     Dim OrigValue As String = ItemModel.Notes
-                    If Me.ChangePropertyValue(Me.ItemModel.Notes, DirectCast(value, String), "Notes") Then
+                    If Me.ChangePropertyValue(Me.ItemModel.Notes, value, "Notes") Then
                         Me.RaisePropertyChanged("Notes")
                     End If
                     Me.ItemModel.MarkAsModified()
@@ -556,7 +556,7 @@ Partial Public Class TaskItemViewModel
         Set(ByVal value As Guid)
             If Me.ItemModel IsNot Nothing Then
                 Dim OrigValue As Guid = Me.ItemModel.RaisedByContactID
-                If Me.ChangePropertyValue(Me.ItemModel.RaisedByContactID, DirectCast(value, Guid), "RaisedByContactID") Then
+                If Me.ChangePropertyValue(Me.ItemModel.RaisedByContactID, value, "RaisedByContactID") Then
                     Me.RaisePropertyChanged("RaisedByContactID")
                     ' No _Visible notification is needed, because RaisedByContactID_Visible does
                     ' not depend on the value.
@@ -656,7 +656,7 @@ Partial Public Class TaskItemViewModel
         Set(ByVal value As Date)
             If Me.ItemModel IsNot Nothing Then
                 Dim OrigValue As Date = Me.ItemModel.RaisedDate
-                If Me.ChangePropertyValue(Me.ItemModel.RaisedDate, DirectCast(value, Date), "RaisedDate") Then
+                If Me.ChangePropertyValue(Me.ItemModel.RaisedDate, value, "RaisedDate") Then
                     Me.RaisePropertyChanged("RaisedDate")
                     Me.RaisePropertyChanged("RaisedDate_Formatted")
                     Me.RaisePropertyChanged("RaisedDate_Visible")
@@ -747,7 +747,7 @@ Partial Public Class TaskItemViewModel
         Set(ByVal value As Guid?)
             If Me.ItemModel IsNot Nothing Then
                 Dim OrigValue As Guid? = Me.ItemModel.RelatesToContactID
-                If Me.ChangePropertyValue(Me.ItemModel.RelatesToContactID, DirectCast(value, Guid?), "RelatesToContactID") Then
+                If Me.ChangePropertyValue(Me.ItemModel.RelatesToContactID, value, "RelatesToContactID") Then
                     Me.RaisePropertyChanged("RelatesToContactID")
                     Me.RaisePropertyChanged("RelatesToContactID_Visible")
                     Me.RaisePropertyChanged("RelatesToContactID_RelatesToContactIDLK")
@@ -855,7 +855,7 @@ Partial Public Class TaskItemViewModel
             If value IsNot Nothing Then
                 If Me.ItemModel IsNot Nothing Then
                     Dim OrigValue As String = ItemModel.TaskDsc
-                    If Me.ChangePropertyValue(Me.ItemModel.TaskDsc, DirectCast(value, String), "TaskDsc") Then
+                    If Me.ChangePropertyValue(Me.ItemModel.TaskDsc, value, "TaskDsc") Then
                         Me.RaisePropertyChanged("TaskDsc")
                     End If
                     Me.ItemModel.MarkAsModified()
@@ -942,7 +942,7 @@ Partial Public Class TaskItemViewModel
         Set(ByVal value As Guid)
             If Me.ItemModel IsNot Nothing Then
                 Dim OrigValue As Guid = Me.ItemModel.TaskItem
-                If Me.ChangePropertyValue(Me.ItemModel.TaskItem, DirectCast(value, Guid), "TaskItem") Then
+                If Me.ChangePropertyValue(Me.ItemModel.TaskItem, value, "TaskItem") Then
                     Me.RaisePropertyChanged("TaskItem")
                 End If
                 Me.ItemModel.MarkAsModified()
