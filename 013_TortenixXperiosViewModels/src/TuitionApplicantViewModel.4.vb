@@ -49,7 +49,7 @@ Partial Public Class TuitionApplicantViewModel
             ' lookup view model is consulted only when there is no item model.
             If ItemModel IsNot Nothing Then
                 If Me.ItemModel.LeaveRequestNotificationDate.HasValue Then
-                    Return CType(Me.ItemModel.LeaveRequestNotificationDate, Date?)
+                    Return Me.ItemModel.LeaveRequestNotificationDate
                 End If
                 Return Nothing
             End If
@@ -253,7 +253,7 @@ Partial Public Class TuitionApplicantViewModel
             If IsDesignMode Then Return "01-Jan-2000"
             If ItemModel IsNot Nothing Then
                 If Me.ItemModel.OfferDate.HasValue Then
-                    Return CType(Me.ItemModel.OfferDate, Date?)
+                    Return Me.ItemModel.OfferDate
                 End If
                 Return Nothing
             End If
@@ -497,7 +497,7 @@ Partial Public Class TuitionApplicantViewModel
             If IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             If ItemModel IsNot Nothing Then
                 If Me.ItemModel.ProgressedFrom.HasValue Then
-                    Return CType(Me.ItemModel.ProgressedFrom, Guid?)
+                    Return Me.ItemModel.ProgressedFrom
                 End If
                 Return Nothing
             End If
@@ -580,7 +580,7 @@ Partial Public Class TuitionApplicantViewModel
             If IsDesignMode Then Return "01-Jan-2000"
             If ItemModel IsNot Nothing Then
                 If Me.ItemModel.ProgressedNotification.HasValue Then
-                    Return CType(Me.ItemModel.ProgressedNotification, Date?)
+                    Return Me.ItemModel.ProgressedNotification
                 End If
                 Return Nothing
             End If
@@ -689,7 +689,7 @@ Partial Public Class TuitionApplicantViewModel
             If IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             If ItemModel IsNot Nothing Then
                 If Me.ItemModel.ProspectusItem.HasValue Then
-                    Return CType(Me.ItemModel.ProspectusItem, Guid?)
+                    Return Me.ItemModel.ProspectusItem
                 End If
                 Return Nothing
             End If
@@ -825,7 +825,7 @@ Partial Public Class TuitionApplicantViewModel
             If IsDesignMode Then Return "01-Jan-2000"
             If ItemModel IsNot Nothing Then
                 If Me.ItemModel.PupilDOB.HasValue Then
-                    Return CType(Me.ItemModel.PupilDOB, Date?)
+                    Return Me.ItemModel.PupilDOB
                 End If
                 Return Nothing
             End If

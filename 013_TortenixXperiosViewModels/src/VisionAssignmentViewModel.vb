@@ -47,7 +47,7 @@ Partial Public Class VisionAssignmentViewModel
             ' then the lookup row, and otherwise Nothing.
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.Moderator.HasValue = True Then
-                    Return DirectCast(Me.ItemModel.Moderator, Guid?)
+                    Return Me.ItemModel.Moderator
                 Else
                     Return Nothing
                 End If
@@ -187,7 +187,7 @@ Partial Public Class VisionAssignmentViewModel
 
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.ModeratorRequested.HasValue = True Then
-                    Return DirectCast(Me.ItemModel.ModeratorRequested, Date?)
+                    Return Me.ItemModel.ModeratorRequested
                 Else
                     Return Nothing
                 End If
@@ -278,7 +278,7 @@ Partial Public Class VisionAssignmentViewModel
             End If
 
             If Me.ItemModel IsNot Nothing Then
-                Return DirectCast(Me.ItemModel.ModeratorResponse, Byte)
+                Return Me.ItemModel.ModeratorResponse
             ElseIf Me.LKVisionAssignmentViewModel IsNot Nothing Then
                 Return Me.LKVisionAssignmentViewModel.GetValue(Of Byte)("ModeratorResponse")
             Else
@@ -363,7 +363,7 @@ Partial Public Class VisionAssignmentViewModel
 
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.ModeratorResponseDate.HasValue = True Then
-                    Return DirectCast(Me.ItemModel.ModeratorResponseDate, Date?)
+                    Return Me.ItemModel.ModeratorResponseDate
                 Else
                     Return Nothing
                 End If
@@ -450,7 +450,7 @@ Partial Public Class VisionAssignmentViewModel
             End If
 
             If Me.ItemModel IsNot Nothing Then
-                Return DirectCast(Me.ItemModel.ModeratorResponseNote, String)
+                Return Me.ItemModel.ModeratorResponseNote
             ElseIf Me.LKVisionAssignmentViewModel IsNot Nothing Then
                 Return Me.LKVisionAssignmentViewModel.GetValue(Of String)("ModeratorResponseNote")
             Else
@@ -523,7 +523,7 @@ Partial Public Class VisionAssignmentViewModel
 
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.Partner.HasValue = True Then
-                    Return DirectCast(Me.ItemModel.Partner, Guid?)
+                    Return Me.ItemModel.Partner
                 Else
                     Return Nothing
                 End If
@@ -637,7 +637,7 @@ Partial Public Class VisionAssignmentViewModel
 
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.PartnerRequested.HasValue = True Then
-                    Return DirectCast(Me.ItemModel.PartnerRequested, Date?)
+                    Return Me.ItemModel.PartnerRequested
                 Else
                     Return Nothing
                 End If
@@ -725,7 +725,7 @@ Partial Public Class VisionAssignmentViewModel
 
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.PartnerResponse.HasValue = True Then
-                    Return DirectCast(Me.ItemModel.PartnerResponse, Byte?)
+                    Return Me.ItemModel.PartnerResponse
                 Else
                     Return Nothing
                 End If
