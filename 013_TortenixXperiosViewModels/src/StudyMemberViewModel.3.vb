@@ -19,7 +19,7 @@ Partial Public Class StudyMemberViewModel
             If IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             If ItemModel IsNot Nothing Then
                 ' A loaded model always takes precedence over the lookup row.
-                Return DirectCast(ItemModel, StudyMemberModel).StudyMember
+                Return ItemModel.StudyMember
             Else
                 If Me.LKStudyMemberViewModel Is Nothing Then
                     ' Returning Nothing from a Guid property yields the default Guid, so with
@@ -39,8 +39,8 @@ Partial Public Class StudyMemberViewModel
             If ItemModel IsNot Nothing Then
                 ' Captured before ChangePropertyValue writes the field, so PropertyModified
                 ' receives the previous value rather than the new one.
-                Dim oldValue As Guid = DirectCast(ItemModel, StudyMemberModel).StudyMember
-                Dim Changed = ChangePropertyValue(DirectCast(ItemModel, StudyMemberModel).StudyMember, Value, "StudyMember")
+                Dim oldValue As Guid = ItemModel.StudyMember
+                Dim Changed = ChangePropertyValue(ItemModel.StudyMember, Value, "StudyMember")
                 If Changed Then
                     RaisePropertyChanged()
                 End If

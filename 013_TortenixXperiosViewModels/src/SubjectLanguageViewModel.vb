@@ -486,7 +486,7 @@ Partial Public Class SubjectLanguageViewModel
 	Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 		' The key comes from ItemModel, or from the lookup's ID when no model is loaded yet.
 		' This is what lets EnsureItemLoadedAsync load an item known only from its lookup row.
-		Return Await GetItemAsync(CType(SubjectLanguage, System.Guid), IncludeDependantsMask)
+		Return Await GetItemAsync(SubjectLanguage, IncludeDependantsMask)
 	End Function
 	Public Overrides Async Function GetItemAsync(ID As System.Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 		Me.IncludeDependantsMask = IncludeDependantsMask

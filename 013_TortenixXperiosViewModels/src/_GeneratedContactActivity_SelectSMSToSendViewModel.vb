@@ -165,7 +165,7 @@ Public Class ContactActivity_SelectSMSToSendViewModel
 
             Else
 
-                Return DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).ContactActivity
+                Return ItemModel.ContactActivity
 
             End If
 
@@ -177,9 +177,9 @@ Public Class ContactActivity_SelectSMSToSendViewModel
 
             ' The old value is read before ChangePropertyValue runs, so that PropertyModified
             ' receives the previous value and not the new one.
-            Dim CurrentValue = DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).ContactActivity
+            Dim CurrentValue = ItemModel.ContactActivity
 
-            If ChangePropertyValue(DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).ContactActivity, value, "ContactActivity") Then
+            If ChangePropertyValue(ItemModel.ContactActivity, value, "ContactActivity") Then
 
                 RaisePropertyChanged("ContactActivity")
 
@@ -294,7 +294,7 @@ Public Class ContactActivity_SelectSMSToSendViewModel
 
             Else
 
-                Return DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).ContactActivityItem
+                Return ItemModel.ContactActivityItem
 
             End If
 
@@ -303,9 +303,9 @@ Public Class ContactActivity_SelectSMSToSendViewModel
 
             If ItemModel Is Nothing Then Exit Property
 
-            Dim CurrentValue = DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).ContactActivityItem
+            Dim CurrentValue = ItemModel.ContactActivityItem
 
-            If ChangePropertyValue(DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).ContactActivityItem, value, "ContactActivityItem") Then
+            If ChangePropertyValue(ItemModel.ContactActivityItem, value, "ContactActivityItem") Then
 
                 RaisePropertyChanged("ContactActivityItem")
 
@@ -406,7 +406,7 @@ Public Class ContactActivity_SelectSMSToSendViewModel
             If ItemModel Is Nothing Then
                 Return Nothing
             Else
-                Return DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).PlainContent
+                Return ItemModel.PlainContent
             End If
 
         End Get
@@ -418,9 +418,9 @@ Public Class ContactActivity_SelectSMSToSendViewModel
 
             If ItemModel Is Nothing Then Exit Property
 
-            Dim CurrentValue = DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).PlainContent
+            Dim CurrentValue = ItemModel.PlainContent
 
-            If ChangePropertyValue(DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).PlainContent, value, "PlainContent") Then
+            If ChangePropertyValue(ItemModel.PlainContent, value, "PlainContent") Then
 
                 RaisePropertyChanged("PlainContent")
 
@@ -527,7 +527,7 @@ Public Class ContactActivity_SelectSMSToSendViewModel
             If ItemModel Is Nothing Then
                 Return Nothing
             Else
-                Return DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).SubstitutionTags
+                Return ItemModel.SubstitutionTags
             End If
 
         End Get
@@ -537,9 +537,9 @@ Public Class ContactActivity_SelectSMSToSendViewModel
 
             If ItemModel Is Nothing Then Exit Property
 
-            Dim CurrentValue = DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).SubstitutionTags
+            Dim CurrentValue = ItemModel.SubstitutionTags
 
-            If ChangePropertyValue(DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).SubstitutionTags, value, "SubstitutionTags") Then
+            If ChangePropertyValue(ItemModel.SubstitutionTags, value, "SubstitutionTags") Then
 
                 RaisePropertyChanged("SubstitutionTags")
 
@@ -645,7 +645,7 @@ Public Class ContactActivity_SelectSMSToSendViewModel
             If ItemModel Is Nothing Then
                 Return Nothing
             Else
-                Return DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).SubstitutionValues
+                Return ItemModel.SubstitutionValues
             End If
 
         End Get
@@ -655,9 +655,9 @@ Public Class ContactActivity_SelectSMSToSendViewModel
 
             If ItemModel Is Nothing Then Exit Property
 
-            Dim CurrentValue = DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).SubstitutionValues
+            Dim CurrentValue = ItemModel.SubstitutionValues
 
-            If ChangePropertyValue(DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).SubstitutionValues, value, "SubstitutionValues") Then
+            If ChangePropertyValue(ItemModel.SubstitutionValues, value, "SubstitutionValues") Then
 
                 RaisePropertyChanged("SubstitutionValues")
 
@@ -761,7 +761,7 @@ Public Class ContactActivity_SelectSMSToSendViewModel
             If ItemModel Is Nothing Then
                 Return Nothing
             Else
-                Return DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).ToAddress
+                Return ItemModel.ToAddress
             End If
 
         End Get
@@ -771,9 +771,9 @@ Public Class ContactActivity_SelectSMSToSendViewModel
 
             If ItemModel Is Nothing Then Exit Property
 
-            Dim CurrentValue = DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).ToAddress
+            Dim CurrentValue = ItemModel.ToAddress
 
-            If ChangePropertyValue(DirectCast(ItemModel, Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel).ToAddress, value, "ToAddress") Then
+            If ChangePropertyValue(ItemModel.ToAddress, value, "ToAddress") Then
 
                 RaisePropertyChanged("ToAddress")
 
