@@ -505,7 +505,7 @@ Partial Public Class StudyWB
 						' ImportBursary to read its fields.
 						Dim br As ImportBursary = Bursaries.Where(Function(ctx) CType(ctx, ImportBursary).BursaryDsc = bNm).FirstOrDefault
 						If br IsNot Nothing Then
-							bidList.Add(CType(br, ImportBursary).BursaryID)
+							bidList.Add(br.BursaryID)
 						Else
 							Dim result As ServerLKModelListReplyContext(Of LKBursaryModel) = Await New DataProxy.BursaryProxy().BursaryLookupAsync($"BursaryDsc='{Replace(bNm, "'", "''")}'")
 							If Not result.Success Then
