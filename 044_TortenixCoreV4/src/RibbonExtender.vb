@@ -112,8 +112,8 @@ Public Class RibbonExtender
         ' applies wherever DisplayHelp appears. InstanceProps sets the size of this group's
         ' instance only.
         vHelpButtonTool = GetTool(vAssistanceGroup, "DisplayHelp", "Display Help", GetType(UltraWinToolbars.ButtonTool), "Display Help Menu", My.Resources.Help16, My.Resources.Help32)
-        DirectCast(vHelpButtonTool, UltraWinToolbars.ButtonTool).SharedPropsInternal.Shortcut = Shortcut.F1
-        CType(vHelpButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
+        vHelpButtonTool.SharedPropsInternal.Shortcut = Shortcut.F1
+        vHelpButtonTool.InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
 
         ' The Exists checks keep the application menu footer and the tab item area from getting a
         ' second DisplayHelp when more than one Extend method runs.
@@ -127,15 +127,15 @@ Public Class RibbonExtender
 
         Dim vAboutButtonTool As UltraWinToolbars.ButtonTool
         vAboutButtonTool = GetTool(vAssistanceGroup, "AboutTortenix", "About Tortenix", GetType(UltraWinToolbars.ButtonTool), "Display Software Information", My.Resources.About16, My.Resources.About32)
-        CType(vAboutButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Normal
+        vAboutButtonTool.InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Normal
 
         Dim vOnTheWebButtonTool As UltraWinToolbars.ButtonTool
         vOnTheWebButtonTool = GetTool(vAssistanceGroup, "TortenixOnTheWeb", "Tortenix on the Web", GetType(UltraWinToolbars.ButtonTool), "Open Tortenix Web Site", My.Resources.Area16, My.Resources.Area16)
-        CType(vOnTheWebButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Normal
+        vOnTheWebButtonTool.InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Normal
 
         Dim vGettingStartedButtonTool As UltraWinToolbars.ButtonTool
         vGettingStartedButtonTool = GetTool(vAssistanceGroup, "StartupHelp", "Getting Started", GetType(UltraWinToolbars.ButtonTool), "Getting Started", My.Resources.GettingStarted16, My.Resources.GettingStarted16)
-        CType(vGettingStartedButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Normal
+        vGettingStartedButtonTool.InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Normal
 
         ExtendedCoreHelp = True
     End Sub
@@ -151,8 +151,8 @@ Public Class RibbonExtender
 
         Dim vHelpButtonTool As UltraWinToolbars.ButtonTool
         vHelpButtonTool = GetTool(vAssistanceGroup, "DisplayHelp", "Display Help", GetType(UltraWinToolbars.ButtonTool), "Display Help Menu", My.Resources.Help16, My.Resources.Help32)
-        DirectCast(vHelpButtonTool, UltraWinToolbars.ButtonTool).SharedPropsInternal.Shortcut = Shortcut.F1
-        CType(vHelpButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
+        vHelpButtonTool.SharedPropsInternal.Shortcut = Shortcut.F1
+        vHelpButtonTool.InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
 
         If Not ParentToolbarManager.Ribbon.ApplicationMenu.FooterToolbar.Tools.Exists("DisplayHelp") Then
             ParentToolbarManager.Ribbon.ApplicationMenu.FooterToolbar.Tools.Add(vHelpButtonTool)
@@ -164,15 +164,15 @@ Public Class RibbonExtender
 
         Dim vCaptureAndEmailButtonTool As UltraWinToolbars.ButtonTool
         vCaptureAndEmailButtonTool = GetTool(vCaptureGroup, "CaptureAndEmail", "Capture and Email", GetType(UltraWinToolbars.ButtonTool), "Capture Screen Shot and Email", My.Resources.CaptureAndEmail16, My.Resources.CaptureAndEmail32)
-        CType(vCaptureAndEmailButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
+        vCaptureAndEmailButtonTool.InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
 
         Dim vCAPPButtonTool As UltraWinToolbars.ButtonTool
         vCAPPButtonTool = GetTool(vCaptureGroup, "CaptureAndPrint", "Capture and Print", GetType(UltraWinToolbars.ButtonTool), "Capture Screen Shot and Print", My.Resources.CaptureAndPrint16, My.Resources.CaptureAndPrint32)
-        CType(vCAPPButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
+        vCAPPButtonTool.InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
 
         Dim vCAPSButtonTool As UltraWinToolbars.ButtonTool
         vCAPSButtonTool = GetTool(vCaptureGroup, "CaptureAndSave", "Capture and Save", GetType(UltraWinToolbars.ButtonTool), "Capture Screen Shot and Save", My.Resources.CaptureAndSave16, My.Resources.CaptureAndSave32)
-        CType(vCAPSButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
+        vCAPSButtonTool.InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
 
         ExtendedHelp = True
     End Sub
@@ -188,8 +188,8 @@ Public Class RibbonExtender
 
         Dim vHelpButtonTool As UltraWinToolbars.ButtonTool
         vHelpButtonTool = GetTool(vAssistanceGroup, "DisplayHelp", "Display Help", GetType(UltraWinToolbars.ButtonTool), "Display Help Menu", My.Resources.Help16, My.Resources.Help32)
-        DirectCast(vHelpButtonTool, UltraWinToolbars.ButtonTool).SharedPropsInternal.Shortcut = Shortcut.F1
-        CType(vHelpButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
+        vHelpButtonTool.SharedPropsInternal.Shortcut = Shortcut.F1
+        vHelpButtonTool.InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
 
         If Not ParentToolbarManager.Ribbon.ApplicationMenu.FooterToolbar.Tools.Exists("DisplayHelp") Then
             ParentToolbarManager.Ribbon.ApplicationMenu.FooterToolbar.Tools.Add(vHelpButtonTool)
@@ -201,31 +201,31 @@ Public Class RibbonExtender
 
         Dim vAboutButtonTool As UltraWinToolbars.ButtonTool
         vAboutButtonTool = GetTool(vAssistanceGroup, "AboutTortenix", "About Tortenix", GetType(UltraWinToolbars.ButtonTool), "Display Software Information", My.Resources.About16, My.Resources.About32)
-        CType(vAboutButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Normal
+        vAboutButtonTool.InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Normal
 
         Dim vOnTheWebButtonTool As UltraWinToolbars.ButtonTool
         vOnTheWebButtonTool = GetTool(vAssistanceGroup, "TortenixOnTheWeb", "Tortenix on the Web", GetType(UltraWinToolbars.ButtonTool), "Open Tortenix Web Site", My.Resources.Area16, My.Resources.Area16)
-        CType(vOnTheWebButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Normal
+        vOnTheWebButtonTool.InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Normal
 
         Dim vGettingStartedButtonTool As UltraWinToolbars.ButtonTool
         vGettingStartedButtonTool = GetTool(vAssistanceGroup, "StartupHelp", "Getting Started", GetType(UltraWinToolbars.ButtonTool), "Getting Started", My.Resources.GettingStarted16, My.Resources.GettingStarted16)
-        CType(vGettingStartedButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Normal
+        vGettingStartedButtonTool.InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Normal
 
         Dim vSupportTicketButtonTool As UltraWinToolbars.ButtonTool
         vSupportTicketButtonTool = GetTool(vAssistanceGroup, "SupportTicket", "Support Tickets", GetType(UltraWinToolbars.ButtonTool), "Support Tickets", My.Resources.Allowance32, My.Resources.SupportTicket32)
-        CType(vSupportTicketButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
+        vSupportTicketButtonTool.InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
 
         Dim vCAPSButtonTool As UltraWinToolbars.ButtonTool
         vCAPSButtonTool = GetTool(vAssistanceGroup, "CaptureAndSave", "Capture and Save", GetType(UltraWinToolbars.ButtonTool), "Capture Screen Shot and Save", My.Resources.CaptureAndSave16, My.Resources.CaptureAndSave32)
-        CType(vCAPSButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
+        vCAPSButtonTool.InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
 
         Dim vCaptureAndEmailButtonTool As UltraWinToolbars.ButtonTool
         vCaptureAndEmailButtonTool = GetTool(vCaptureGroup, "CaptureAndEmail", "Capture and Email", GetType(UltraWinToolbars.ButtonTool), "Capture Screen Shot and Email", My.Resources.CaptureAndEmail16, My.Resources.CaptureAndEmail32)
-        CType(vCaptureAndEmailButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
+        vCaptureAndEmailButtonTool.InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
 
         Dim vCAPPButtonTool As UltraWinToolbars.ButtonTool
         vCAPPButtonTool = GetTool(vCaptureGroup, "CaptureAndPrint", "Capture and Print", GetType(UltraWinToolbars.ButtonTool), "Capture Screen Shot and Print", My.Resources.CaptureAndPrint16, My.Resources.CaptureAndPrint32)
-        CType(vCAPPButtonTool, UltraWinToolbars.ButtonTool).InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
+        vCAPPButtonTool.InstanceProps.PreferredSizeOnRibbon = RibbonToolSize.Large
 
         ExtendedSupportTickets = True
     End Sub
