@@ -536,7 +536,7 @@ Public Class Debtor
             ' Increment Progress
             RowCount += 1
             If dSetProgressValue IsNot Nothing Then
-                dSetProgressValue.DynamicInvoke(New Object() {CInt(RowCount)})
+                dSetProgressValue.DynamicInvoke(New Object() {RowCount})
             End If
 
             ' Set progress Percentage completed text

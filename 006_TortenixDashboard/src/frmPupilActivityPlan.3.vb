@@ -140,7 +140,7 @@ Partial Public Class frmPupilActivityPlan
             If Not m_tblProvisionType Is Nothing Then
                 ' The combo is set before the ValueChanged handler is attached in
                 ' CreateBlankActivityPlan, so this default triggers no provision-type change.
-                Me.cbxProvisionType.Value = CType(DefaultProvisionType, Guid)
+                Me.cbxProvisionType.Value = DefaultProvisionType
             End If
         End If
 
