@@ -466,7 +466,7 @@ Public Class DataImportGroupMembers
                                     groupMember.StartDate = CDate(drDataImport.Item("GroupMemberStartDate"))
 
                                     If drDataImport.Item("GroupMemberRole").ToString <> "0" AndAlso drDataImport.Item("GroupMemberRole").ToString <> "" Then
-                                        groupMember.Part = CType(drDataImport.Item("GroupMemberRole").ToString, Global.System.String)
+                                        groupMember.Part = drDataImport.Item("GroupMemberRole").ToString
                                     End If
 
                                     If drDataImport.Item("GroupMemberFinishDate").ToString <> "0" AndAlso drDataImport.Item("GroupMemberFinishDate").ToString <> "" Then

@@ -663,7 +663,7 @@ Public Class DataImportTuition
                             assessments = sss.AssessmentLookup(False)
                         End Using
                         For Each s As DataObject.dtoAssessmentLookup In assessments
-                            If CStr(r("TuitionStartAssessment").ToString) = s.AssessmentCode Then
+                            If r("TuitionStartAssessment").ToString = s.AssessmentCode Then
                                 tuitionInfo.Assessment = s.ID
                             End If
                         Next

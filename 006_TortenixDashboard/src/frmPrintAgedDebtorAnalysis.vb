@@ -68,9 +68,9 @@ Public Class frmPrintAgedDebtorAnalysis
 
         ' Headings name the three months before today, without a year. AddMonths crosses the year,
         ' so in January they read December, November, October.
-        rptPack.RunTimeLocalFields.Add("__ReportMonth1", MonthName(CDate(Now.Date).AddMonths(-1).Month))
-        rptPack.RunTimeLocalFields.Add("__ReportMonth2", MonthName(CDate(Now.Date).AddMonths(-2).Month))
-        rptPack.RunTimeLocalFields.Add("__ReportMonth3", MonthName(CDate(Now.Date).AddMonths(-3).Month))
+        rptPack.RunTimeLocalFields.Add("__ReportMonth1", MonthName(Now.Date.AddMonths(-1).Month))
+        rptPack.RunTimeLocalFields.Add("__ReportMonth2", MonthName(Now.Date.AddMonths(-2).Month))
+        rptPack.RunTimeLocalFields.Add("__ReportMonth3", MonthName(Now.Date.AddMonths(-3).Month))
 
         Reports.Add(rptPack)
 

@@ -24,9 +24,9 @@ Partial Public Class frmPupilPayer
         If ParameterFinance.tblParameterFinance(Common.ConnectionKey).ManualDebtorAccountNo Then
             Dim dtoDebtorList As New List(Of dtoDebtorLookup)
 
-            If CStr(Me.txtDebtorAccountNo.Text) <> "" Then
+            If Me.txtDebtorAccountNo.Text <> "" Then
                 Using coDebtor As New Debtor(Common.ConnectionKey)
-                    dtoDebtorList = coDebtor.DebtorLookup(True, tblDebtor.Classification, "AccountNo", CStr(Me.txtDebtorAccountNo.Text))
+                    dtoDebtorList = coDebtor.DebtorLookup(True, tblDebtor.Classification, "AccountNo", Me.txtDebtorAccountNo.Text)
                 End Using
                 ' Only the first match is compared. A match on this debtor's own ID is not a
                 ' clash. Answering Yes saves despite the reused number.
@@ -253,7 +253,7 @@ Partial Public Class frmPupilPayer
                 ' six digits, so "42" shows as "000042"; "1234567" stays as it is. Non-numeric
                 ' values show unchanged. A value beyond Integer range makes CInt throw.
                 If tblDebtor.AccountNo = "" Then
-                    Me.txtDebtorAccountNo.Text = CStr("000000")
+                    Me.txtDebtorAccountNo.Text = "000000"
                 Else
                     If IsNumeric(tblDebtor.AccountNo) = True Then
                         Me.txtDebtorAccountNo.Text = Format(CInt(tblDebtor.AccountNo), "000000")

@@ -110,7 +110,7 @@ Partial Public Class frmRecordCardBase
                 tbt.SharedProps.Caption = fi.Name.Replace(fi.Extension, "")
                 m_htToolDynamicMenuItems.Add(SKey, New DynamicMenuItem(CType(fi.FullName, DynamicMenuItem.DynamicMenuTypeEnum), _
                                                                        ComInfoList.Item(0), _
-                                                                       CStr(tbt.SharedProps.Caption)))
+                                                                       tbt.SharedProps.Caption))
                 LastMenuKey += 1
                 tbt.SharedProps.DisplayStyle = ToolDisplayStyle.ImageAndText
                 ' The button takes the small image of its parent menu.

@@ -448,7 +448,7 @@ Partial Public Class frmRecordCardBase
         Dim ctl As Control
         For Each ctl In Parentctl.Controls
             If TypeOf ctl Is UltraTabControl Then
-                For Each tb As UltraTab In DirectCast(CType(ctl, UltraTabControl), UltraTabControl).Tabs
+                For Each tb As UltraTab In CType(ctl, UltraTabControl).Tabs
                     ' The lookup key is the function key, "-", and the tab key; for example "Cust"
                     ' and "Notes" give "Cust-Notes". Tabs with no entry are left as they are.
                     If Common.LoadedFunctionList.ContainsKey(m_FunctionKey & "-" & tb.Key) Then

@@ -77,7 +77,7 @@ Public Class frmUserField
 
 
         'Check for main form tab and add if not present
-        If Not CBool((From tblUserTab As tblUserTab In tblUserTabList Where tblUserTab.TabKey = "(MainForm)" AndAlso Not tblUserTab.ChangeTracker.State = ObjectState.Deleted Select tblUserTab).Any) Then
+        If Not (From tblUserTab As tblUserTab In tblUserTabList Where tblUserTab.TabKey = "(MainForm)" AndAlso Not tblUserTab.ChangeTracker.State = ObjectState.Deleted Select tblUserTab).Any Then
             Dim tblNewTab As New tblUserTab
             tblNewTab.UserTab = Guid.NewGuid
             tblNewTab.FunctionKey = UpdateContext.FunctionKey

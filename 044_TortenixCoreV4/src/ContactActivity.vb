@@ -201,7 +201,7 @@ Public Class ContactActivity
     End Sub
 
     Private Function getdtoContactActivityCacheFilePath() As String
-        Dim sDir As New System.IO.DirectoryInfo(System.IO.Path.Combine(System.IO.Path.Combine(CStr(TortenixUserSettings.GetUserSettingsDirectory), "LocalCache"), String.Format("Cloud_{0}", Tortenix.Connector.ConnectorSharedData.curConnection.TortenixCustomerNo)))
+        Dim sDir As New System.IO.DirectoryInfo(System.IO.Path.Combine(System.IO.Path.Combine(TortenixUserSettings.GetUserSettingsDirectory, "LocalCache"), String.Format("Cloud_{0}", Tortenix.Connector.ConnectorSharedData.curConnection.TortenixCustomerNo)))
         If Not sDir.Exists Then
             sDir.Create()
         End If
