@@ -35,9 +35,9 @@ Public Class tblContractRateDetail
     ''' </summary>
     Public Sub New()
         ContractRateDetail = System.Guid.NewGuid()
-        ContractRate = CType(System.Guid.Empty,System.Guid)
-        EffectiveDate = CType(System.DateTime.MinValue,System.DateTime)
-        Rate = CType(System.Decimal.Zero,Decimal)
+        ContractRate = System.Guid.Empty
+        EffectiveDate = System.DateTime.MinValue
+        Rate = System.Decimal.Zero
     End Sub
 
     ''' <summary>
@@ -402,15 +402,15 @@ Public Class tblCreditTransfer
     ''' </summary>
     Public Sub New()
         TransID = System.Guid.NewGuid()
-        Bank = CType(System.Guid.Empty,System.Guid)
+        Bank = System.Guid.Empty
         AccountType = CType(0,Short )
-		AccountNo = CType(System.Guid.Empty,System.Guid)
-        GoodsValue = CType(System.Decimal.Zero,Decimal)
-		VATCode = CType(System.Guid.Empty,System.Guid)
+		AccountNo = System.Guid.Empty
+        GoodsValue = System.Decimal.Zero
+		VATCode = System.Guid.Empty
         VATRate = CType(0,Single)
-        VATValue = CType(System.Decimal.Zero,Decimal)
-        Narrative = CType("",String)
-        Department =CType(System.Guid.Empty,System.Guid)
+        VATValue = System.Decimal.Zero
+        Narrative = ""
+        Department =System.Guid.Empty
     End Sub
 
     Public Function EntityKey() As Guid Implements IObjectWithChangeTracker.EntityKey

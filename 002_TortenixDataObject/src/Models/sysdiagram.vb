@@ -189,7 +189,7 @@ Public Class sysdiagram
 
 #Region "IEntityWithKey"
     Public Function EntityKey() As System.Guid Implements IObjectWithChangeTracker.EntityKey
-        Return CType(System.Guid.Empty, System.Guid)
+        Return System.Guid.Empty
     End Function
 
     Public Function GetRecordKey() As String Implements IObjectWithChangeTracker.GetRecordKey

@@ -97,7 +97,7 @@ Namespace Models
             ' The field starts as Nothing, and Object.Equals treats Nothing and "" as different.
             ' So unlike the Guid default, this assignment does pass through the setter: it records
             ' an original value and raises PropertyChanged.
-            Me.QualificationDsc = CType("", String)
+            Me.QualificationDsc = ""
         End Sub
 
         Public Function EntityKey() As System.Guid Implements IObjectWithChangeTracker.EntityKey
