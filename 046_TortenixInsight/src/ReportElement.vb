@@ -400,7 +400,7 @@ Public MustInherit Class ReportElement
         End If
         If Report.ChildBands.Count <> 0 Then
             Dim m_ChildBand As Band
-            m_ChildBand = CType(Report.ChildBands(0), Band)
+            m_ChildBand = Report.ChildBands(0)
             Do Until m_ChildBand Is Nothing
                 m_MaxHeight = ImageAreaMaxHeight(m_ChildBand.Header, ImageKey)
                 If m_MaxHeight > m_TotalHeight Then m_TotalHeight = m_MaxHeight
@@ -411,7 +411,7 @@ Public MustInherit Class ReportElement
                     If m_MaxHeight > m_TotalHeight Then m_TotalHeight = m_MaxHeight
                 End If
                 If m_ChildBand.ChildBands.Count <> 0 Then
-                    m_ChildBand = CType(m_ChildBand.ChildBands(0), Band)
+                    m_ChildBand = m_ChildBand.ChildBands(0)
                 Else
                     m_ChildBand = Nothing
                 End If

@@ -393,8 +393,8 @@ Partial Public Class frmAnalysis
         Try
             ' This assumes the first control on each selected tab is a workspace and then a data
             ' collection. Otherwise the exception is swallowed.
-            With CType(CType(tcAnalysis.SelectedTab.TabPage.Controls(0), AnalysisWorkspace), AnalysisWorkspace)
-                With CType(CType(.tcWorkspace.SelectedTab.TabPage.Controls(0), AnalysisDataCollection), AnalysisDataCollection)
+            With CType(tcAnalysis.SelectedTab.TabPage.Controls(0), AnalysisWorkspace)
+                With CType(.tcWorkspace.SelectedTab.TabPage.Controls(0), AnalysisDataCollection)
                     If TypeOf .tcDataCollection.SelectedTab.TabPage.Controls(0) Is AnalysisDocument Then
                         With CType(.tcDataCollection.SelectedTab.TabPage.Controls(0), AnalysisDocument)
 

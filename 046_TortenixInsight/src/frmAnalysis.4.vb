@@ -84,7 +84,7 @@ Partial Public Class frmAnalysis
             Case "RefreshDocument"
                 ' Redisplays whichever document GetCurrentAnalysisDocument returns. The cast fails
                 ' if it is not an AnalysisDocument.
-                CType(Me.GetCurrentAnalysisDocument, AnalysisDocument).Display()
+                Me.GetCurrentAnalysisDocument.Display()
                 Return True
             Case "SaveDocumentDefinition"
                 ' Template tabs hold an AnalysisTemplate whose first child control is the
@@ -96,10 +96,10 @@ Partial Public Class frmAnalysis
                 Else
                     Dim Workspace As AnalysisWorkspace = tcAnalysis.SelectedTab.TabPage.Controls.Item(0)
                     Dim Analysis As AnalysisDataCollection = Workspace.tcWorkspace.SelectedTab.TabPage.Controls.Item(0)
-                    CType(Me.GetCurrentAnalysisDocument, AnalysisDocument).SaveDefinition()
+                    Me.GetCurrentAnalysisDocument.SaveDefinition()
                     ' The Save button is disabled only when saving cleared ModifiedDesign. If the
                     ' save did not complete, the button stays enabled.
-                    If CType(Me.GetCurrentAnalysisDocument, AnalysisDocument).ModifiedDesign = False Then
+                    If Me.GetCurrentAnalysisDocument.ModifiedDesign = False Then
                         tbManager.Tools("SaveDocumentDefinition").SharedProps.Enabled = False
                     End If
                 End If
@@ -112,8 +112,8 @@ Partial Public Class frmAnalysis
                 Else
                     Dim Workspace As AnalysisWorkspace = tcAnalysis.SelectedTab.TabPage.Controls.Item(0)
                     Dim Analysis As AnalysisDataCollection = Workspace.tcWorkspace.SelectedTab.TabPage.Controls.Item(0)
-                    CType(Me.GetCurrentAnalysisDocument, AnalysisDocument).SaveDefinitionAs()
-                    If CType(Me.GetCurrentAnalysisDocument, AnalysisDocument).ModifiedDesign = False Then
+                    Me.GetCurrentAnalysisDocument.SaveDefinitionAs()
+                    If Me.GetCurrentAnalysisDocument.ModifiedDesign = False Then
                         tbManager.Tools("SaveDocumentDefinition").SharedProps.Enabled = False
                     End If
                 End If

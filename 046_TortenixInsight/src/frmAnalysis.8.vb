@@ -34,10 +34,10 @@ Partial Public Class frmAnalysis
                     ' A workspace tab holds workspace, then data collection, then document, each
                     ' as the first control of the selected tab page. Any other tab is cast as a
                     ' template whose first control is the document.
-                    If TypeOf CType(tcAnalysis.SelectedTab.TabPage.Controls(0), Control) Is AnalysisWorkspace Then
+                    If TypeOf tcAnalysis.SelectedTab.TabPage.Controls(0) Is AnalysisWorkspace Then
                         Dim WorkspaceSelected As AnalysisWorkspace = CType(tcAnalysis.SelectedTab.TabPage.Controls(0), AnalysisWorkspace)
                         Dim DataCollectionSelected As AnalysisDataCollection = CType(WorkspaceSelected.tcWorkspace.SelectedTab.TabPage.Controls(0), AnalysisDataCollection)
-                        If TypeOf CType(DataCollectionSelected.tcDataCollection.SelectedTab.TabPage.Controls(0), Control) Is AnalysisDocument Then
+                        If TypeOf DataCollectionSelected.tcDataCollection.SelectedTab.TabPage.Controls(0) Is AnalysisDocument Then
                             DocumentSelected = CType(DataCollectionSelected.tcDataCollection.SelectedTab.TabPage.Controls(0), AnalysisDocument)
                         Else
                             ' If the selected data-collection tab does not hold a document, the
@@ -376,8 +376,8 @@ Partial Public Class frmAnalysis
         tcAnalysis.Style = UltraWinTabControl.UltraTabControlStyle.Default
         tbManager.Ribbon.SelectedTab = tbManager.Ribbon.Tabs("Data")
         'Add A Document:
-        Dim Workspace As AnalysisWorkspace = CType(CType(tcAnalysis.SelectedTab.TabPage.Controls(0), AnalysisWorkspace), AnalysisWorkspace)
-        Dim DataCollection As AnalysisDataCollection = CType(CType(Workspace.tcWorkspace.SelectedTab.TabPage.Controls(0), AnalysisDataCollection), AnalysisDataCollection)
+        Dim Workspace As AnalysisWorkspace = CType(tcAnalysis.SelectedTab.TabPage.Controls(0), AnalysisWorkspace)
+        Dim DataCollection As AnalysisDataCollection = CType(Workspace.tcWorkspace.SelectedTab.TabPage.Controls(0), AnalysisDataCollection)
         ' These handlers route the data collection's design, data, print and page events to this
         ' form.
         AddHandler DataCollection.DefinitionDesignModified, AddressOf AnalysisDataCollection_DefinitionDesignModified
