@@ -186,7 +186,7 @@ Public MustInherit Class DataObjectRowBase
         Try
 
             For Each pi As PropertyInfo In Me.GetType.GetProperties
-                If pi.Name = PropertyName Then Return CType(pi.GetValue(Me, Nothing), Object)
+                If pi.Name = PropertyName Then Return pi.GetValue(Me, Nothing)
             Next
         Catch ex As Exception
             Throw New Exception(String.Format("Can not get value for property {0} on data object type {1}", PropertyName, Me.ToString), ex)

@@ -44,7 +44,7 @@ Namespace Models
 
 
         Public Function EntityKey() As Guid Implements IObjectWithChangeTracker.EntityKey
-            Return CType(_transID, Guid)
+            Return _transID
         End Function
 
         Public Function GetRecordKey() As String Implements IObjectWithChangeTracker.GetRecordKey

@@ -37,7 +37,7 @@ Namespace Models
 
         Public Sub New()
             ' Every field is set through its property, so the usual setter rules apply here too.
-            ExamID = CType(System.Guid.NewGuid, Guid)
+            ExamID = System.Guid.NewGuid
             Accepted = False
             AccompanistFee = 0D
             ExamBoard = Guid.Empty

@@ -41,7 +41,7 @@ Namespace Models
 
 
         Public Function EntityKey() As Guid Implements IObjectWithChangeTracker.EntityKey
-            Return CType(_teacherActivity, Guid)
+            Return _teacherActivity
         End Function
 
         Public Function GetRecordKey() As String Implements IObjectWithChangeTracker.GetRecordKey

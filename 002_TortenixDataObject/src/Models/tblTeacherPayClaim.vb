@@ -387,7 +387,7 @@ Namespace Models
         ''' PayClaimDate and VenueContactID are not assigned and keep their type defaults.
         ''' </summary>
         Sub New()
-            Me.TeacherPayClaim = CType(System.Guid.NewGuid, Guid)
+            Me.TeacherPayClaim = System.Guid.NewGuid
             Me.LedgerCode = CType(Nothing, Guid)
             Me.BackPay = CType(0, Decimal)
             Me.Duration = CType(0, Short)

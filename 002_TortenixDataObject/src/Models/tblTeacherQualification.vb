@@ -92,7 +92,7 @@ Namespace Models
 #End Region
 
         Sub New()
-            Me.TeacherQualification = CType(System.Guid.NewGuid, Guid)
+            Me.TeacherQualification = System.Guid.NewGuid
             Me.TeacherID = CType(Nothing, Guid)
             ' The field starts as Nothing, and Object.Equals treats Nothing and "" as different.
             ' So unlike the Guid default, this assignment does pass through the setter: it records
