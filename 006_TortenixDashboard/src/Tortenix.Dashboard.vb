@@ -528,7 +528,7 @@ Public Class Debtor
             ' DynamicInvoke passes one Integer, so each progress delegate must take exactly one
             ' argument of that type. The maximum counts every journal line, including lines that
             ' are not DD lines.
-            dSetProgressMaximum.DynamicInvoke(New Object() {CInt(tblJournal.tblJournalLines.Count)})
+            dSetProgressMaximum.DynamicInvoke(New Object() {tblJournal.tblJournalLines.Count})
         End If
 
         For Each tblJournalLine As Tortenix.DataObject.Models.tblJournalLine In tblJournal.tblJournalLines

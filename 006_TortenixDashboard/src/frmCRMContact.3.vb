@@ -540,7 +540,7 @@ Partial Public Class frmCRMContact
         Dim OL As List(Of Tortenix.DataObject.Models.tblContact) = New List(Of DataObject.Models.tblContact)
 
         Using ProxyContact As New Contact(CoreV4.Common.ConnectionKey)
-            OL = ProxyContact.GetContactAssociationsForChildContactRecord(CType(m_tblContact.ContactID, Guid))
+            OL = ProxyContact.GetContactAssociationsForChildContactRecord(m_tblContact.ContactID)
         End Using
 
         bsParentContacts.DataSource = OL
