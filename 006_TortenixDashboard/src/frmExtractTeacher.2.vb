@@ -265,7 +265,7 @@ Partial Public Class frmExtractTeacher
                 End If
             Else
                 'Send to Insight
-                Dim As3 As New frmAnalysis
+                Dim frm As New frmAnalysis
                 If DynamicMenuItem IsNot Nothing Then
                     Dim pdi As New Dictionary(Of String, Object)
                     pdi.Add("UserName", CoreV4.Common.CurrenttblUser.tblContact.FirstName & " " & CoreV4.Common.CurrenttblUser.tblContact.LastName)
@@ -274,13 +274,13 @@ Partial Public Class frmExtractTeacher
 
                     ' On the Insight path, a False result shows a generic error and stops. The
                     ' menu item path also passes the form caption and the user's details.
-                    If As3.Display(Me.MenuCaption, SQL, DynamicMenuItem, pdi) = False Then
+                    If frm.Display(Me.MenuCaption, SQL, DynamicMenuItem, pdi) = False Then
                         CoreV4.CoreFunctions.ShowErrorMessage("There is a problem performing this action", "Open Insight")
                         Exit Sub
                     End If
                 Else
                     Dim ci As List(Of CoreV4.CommunicationInfo) = CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblTeacher")
-                    If As3.Display(SQL, ci(0), TortenixInsightOption) = False Then
+                    If frm.Display(SQL, ci(0), TortenixInsightOption) = False Then
                         CoreV4.CoreFunctions.ShowErrorMessage("There is a problem performing this action", "Open Insight")
                         Exit Sub
                     End If
