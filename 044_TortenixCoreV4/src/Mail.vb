@@ -207,14 +207,14 @@ Public Class Mail
                     If curSMTPSettings.SMTPUsername = "" Then
                         TortenixSmtpClient.Credentials = System.Net.CredentialCache.DefaultNetworkCredentials
                     Else
-                        Dim semanticNetworkCredentials = New System.Net.NetworkCredential
+                        Dim smtpCredentials = New System.Net.NetworkCredential
 
-                        semanticNetworkCredentials.UserName = curSMTPSettings.SMTPUsername
-                        semanticNetworkCredentials.Password = curSMTPSettings.getPlainTextPassword
-                        semanticNetworkCredentials.Domain = curSMTPSettings.SMTPDomainName
+                        smtpCredentials.UserName = curSMTPSettings.SMTPUsername
+                        smtpCredentials.Password = curSMTPSettings.getPlainTextPassword
+                        smtpCredentials.Domain = curSMTPSettings.SMTPDomainName
 
                         TortenixSmtpClient.UseDefaultCredentials = False
-                        TortenixSmtpClient.Credentials = semanticNetworkCredentials
+                        TortenixSmtpClient.Credentials = smtpCredentials
                         TortenixSmtpClient.EnableSsl = curSMTPSettings.SMTPEnableSSl
                     End If
                     TortenixSmtpClient.Send(message)
@@ -431,14 +431,14 @@ Public Class Mail
                     If curSMTPSettings.SMTPUsername = "" Then
                         TortenixSmtpClient.Credentials = System.Net.CredentialCache.DefaultNetworkCredentials
                     Else
-                        Dim semanticNetworkCredentials = New System.Net.NetworkCredential
+                        Dim smtpCredentials = New System.Net.NetworkCredential
 
-                        semanticNetworkCredentials.UserName = curSMTPSettings.SMTPUsername
-                        semanticNetworkCredentials.Password = curSMTPSettings.getPlainTextPassword
-                        semanticNetworkCredentials.Domain = curSMTPSettings.SMTPDomainName
+                        smtpCredentials.UserName = curSMTPSettings.SMTPUsername
+                        smtpCredentials.Password = curSMTPSettings.getPlainTextPassword
+                        smtpCredentials.Domain = curSMTPSettings.SMTPDomainName
 
                         TortenixSmtpClient.UseDefaultCredentials = False
-                        TortenixSmtpClient.Credentials = semanticNetworkCredentials
+                        TortenixSmtpClient.Credentials = smtpCredentials
                         TortenixSmtpClient.EnableSsl = curSMTPSettings.SMTPEnableSSl
                     End If
                     TortenixSmtpClient.Send(message)
