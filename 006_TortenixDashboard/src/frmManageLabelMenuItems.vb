@@ -246,9 +246,9 @@ Public Class frmManageLabelMenuItems
                 Case ".defx"
                     doctype = 1
                 Case ".ltrx"
-                    doctype = 2
+                    doctype = CoreEnums.DocumentTypeEnum.DOC_TRANSFORM
                 Case ".lblx"
-                    doctype = 3
+                    doctype = CoreEnums.DocumentTypeEnum.DOC_LABELS
                 Case Else
                     ' Unrecognised extensions are stored as type 9.
                     doctype = 9

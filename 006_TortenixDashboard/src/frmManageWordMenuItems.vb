@@ -247,13 +247,13 @@ Public Class frmManageWordMenuItems
                 Case ".defx"
                     doctype = 1
                 Case ".ltrx"
-                    doctype = 2
+                    doctype = CoreEnums.DocumentTypeEnum.DOC_TRANSFORM
                 Case ".lblx"
-                    doctype = 3
+                    doctype = CoreEnums.DocumentTypeEnum.DOC_LABELS
                 Case ".docx"
-                    doctype = 4
+                    doctype = CoreEnums.DocumentTypeEnum.DOC_TRANSFORM_DOCX
                 Case ".dotx"
-                    doctype = 5
+                    doctype = CoreEnums.DocumentTypeEnum.DOC_TRANSFORM_DOTX
                 Case Else
                     ' Unrecognised extensions are stored as type 9.
                     doctype = 9

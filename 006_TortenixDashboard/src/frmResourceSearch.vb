@@ -43,7 +43,7 @@ Public Class frmResourceSearch
         If ResourceList IsNot Nothing Then
             For Each oLookup In ResourceList
                 ' Only available resources (status 0) of the asked type that are not taken.
-                If oLookup.ResourceStatus <> 0 Then Continue For
+                If oLookup.ResourceStatus <> tblResource.ResourceStatusTypes.Available Then Continue For
                 If m_ResourceType.HasValue AndAlso oLookup.ResourceType <> m_ResourceType.Value Then Continue For
                 If oLookup.ID.HasValue AndAlso m_NonAvailableList.Contains(oLookup.ID.Value) Then Continue For
                 Found.Add(oLookup)
