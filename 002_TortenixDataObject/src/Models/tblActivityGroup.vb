@@ -389,8 +389,7 @@ Public Class tblActivityGroup
         Using stream As New MemoryStream
             dcs.WriteObject(stream, Me)
             stream.Position = 0
-            Dim obj = DirectCast(dcs.ReadObject(stream), tblActivityGroup)
-            Return obj
+            Return DirectCast(dcs.ReadObject(stream), tblActivityGroup)
         End Using
     End Function
 

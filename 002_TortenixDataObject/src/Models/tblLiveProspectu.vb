@@ -131,8 +131,7 @@ Namespace Models
                 ' The stream must be rewound after writing, or ReadObject starts at the end and
                 ' fails.
                 msMemoryStream.Position = 0
-                Dim returnVar = DirectCast(dcsSerialize.ReadObject(msMemoryStream), tblLiveProspectu)
-                Return returnVar
+                Return DirectCast(dcsSerialize.ReadObject(msMemoryStream), tblLiveProspectu)
             End Using
         End Function
         <DataMember()> _

@@ -168,8 +168,7 @@ Namespace Models
             Using mstream As New System.IO.MemoryStream()
                 DataContractSer.WriteObject(mstream, Me)
                 mstream.Position = 0
-                Dim Result = DirectCast(DataContractSer.ReadObject(mstream), tblMedia)
-                Return Result
+                Return DirectCast(DataContractSer.ReadObject(mstream), tblMedia)
             End Using
                         
         End Function

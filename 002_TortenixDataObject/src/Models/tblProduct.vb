@@ -404,8 +404,7 @@ Implements IRecordCard, IObjectWithChangeTracker, INotifyPropertyChanged
     Using ms As New IO.MemoryStream()
       dcs.WriteObject(ms, Me)
       ms.Position = 0
-      Dim obj As tblProduct = CType(dcs.ReadObject(ms), tblProduct)
-      Return obj
+      Return CType(dcs.ReadObject(ms), tblProduct)
     End Using
   End Function
 

@@ -224,8 +224,7 @@ Namespace Models
                 ' The deserializer does not run New. The clone's fields hold exactly what was
                 ' written, and OnDeserializedMethod turns tracking on in the copy even if the
                 ' source had it off.
-                Dim result = DirectCast(serializer.ReadObject(stream), tblTeacherContractYear)
-                Return result
+                Return DirectCast(serializer.ReadObject(stream), tblTeacherContractYear)
             End Using
         End Function
 

@@ -272,8 +272,7 @@ Namespace Models
                 ' The stream must be rewound after writing, because ReadObject starts at the
                 ' current position.
                 ms.Position = 0
-                Dim obj As tblUser = DirectCast(s.ReadObject(ms), tblUser)
-                Return obj
+                Return DirectCast(s.ReadObject(ms), tblUser)
             End Using
         End Function
 
