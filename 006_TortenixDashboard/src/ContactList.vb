@@ -92,8 +92,7 @@ Public Class ContactList
             LK.AddFilter("Archive",
                          Manager.DataObject.DataObjectLookupRowBase.FilterOperator.EqualTo, False)
         End If
-        Dim Results = LK.GetFilteredLookupList
-        Return Results
+        Return LK.GetFilteredLookupList
     End Function
 
 End Class

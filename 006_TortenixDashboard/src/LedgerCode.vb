@@ -17,13 +17,11 @@ Public Class LedgerCode
         Return New EndpointAddress(DashboardCloudService.getEndpointAddress("LedgerCode", "EducationFinance"))
     End Function
     Public Function GetLedgerCode(LedgerCode As Guid) As tblLedgerCode
-        Dim res = Client.GetLedgerCode(ConnectionKey, LedgerCode)
-        Return res
+        Return Client.GetLedgerCode(ConnectionKey, LedgerCode)
     End Function
 
     Public Function GetLedgerCodeByActivityRate(ActivityRate As Guid) As tblLedgerCode
-        Dim res = Client.GetLedgerCodeByActivityRate(ConnectionKey, ActivityRate)
-        Return res
+        Return Client.GetLedgerCodeByActivityRate(ConnectionKey, ActivityRate)
     End Function
 
     ''' <summary>

@@ -17,8 +17,7 @@ Public Class Loan
         Return New EndpointAddress(DashboardCloudService.getEndpointAddress("Loan", "EducationFinance"))
     End Function
     Public Function GetLoan(Loan As Guid) As tblLoan
-        Dim res = Client.GetLoan(ConnectionKey, Loan)
-        Return res
+        Return Client.GetLoan(ConnectionKey, Loan)
     End Function
 
     ''' <summary>

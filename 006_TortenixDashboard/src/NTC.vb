@@ -17,8 +17,7 @@ Public Class NTC
         Return New EndpointAddress(DashboardCloudService.getEndpointAddress("NTC", "EducationFinance"))
     End Function
     Public Function GetNTC(NTC As Guid) As tblNTC
-        Dim res = Client.GetNTC(ConnectionKey, NTC)
-        Return res
+        Return Client.GetNTC(ConnectionKey, NTC)
     End Function
 
     Public Sub UpdateNTC(UpdateContext As UpdateContext, tblNTC As tblNTC)

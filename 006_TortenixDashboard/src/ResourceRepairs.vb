@@ -88,7 +88,6 @@ Public Class ResourceRepairs
         End If
     End Sub
     Public Function RepairerLookup(IncludeArchive As Boolean) As List(Of dtoRepairerLookup)
-        Dim Result = New List(Of dtoRepairerLookup)(Client.RepairerLK(ConnectionKey))
-        Return Result
+        Return New List(Of dtoRepairerLookup)(Client.RepairerLK(ConnectionKey))
     End Function
 End Class
