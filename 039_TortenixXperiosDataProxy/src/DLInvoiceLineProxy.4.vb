@@ -102,7 +102,7 @@ Partial Public Class DLInvoiceLineProxy
 								' DirectCast throws if a model is not a
 								' LedgerTransactionModel. That exception is caught below and
 								' reported the same way as a database error.
-								UpdateSqlCmd.Parameters.AddWithValue("@TransID", DirectCast(object_dlinvoiceline, LedgerTransactionModel).TransID.ToString)
+								UpdateSqlCmd.Parameters.AddWithValue("@TransID", object_dlinvoiceline.TransID.ToString)
 								UpdateSqlCmd.Parameters.AddWithValue("@TransLineNo", object_dlinvoiceline.TransLineNo)
 								UpdateSqlCmd.Parameters.AddWithValue("@VATCode", object_dlinvoiceline.VATCode.ToString)
 								UpdateSqlCmd.Parameters.AddWithValue("@VATRate", object_dlinvoiceline.VATRate)
@@ -125,7 +125,7 @@ Partial Public Class DLInvoiceLineProxy
 								UpdateSqlCmd.Parameters.AddWithValue("@DeliveryCharge", object_dlinvoiceline.DeliveryCharge)
 								UpdateSqlCmd.Parameters.AddWithValue("@GoodsValue", object_dlinvoiceline.GoodsValue)
 								UpdateSqlCmd.Parameters.AddWithValue("@VATValue", object_dlinvoiceline.VATValue)
-								UpdateSqlCmd.Parameters.AddWithValue("@Narrative", DirectCast(object_dlinvoiceline, LedgerTransactionModel).Narrative)
+								UpdateSqlCmd.Parameters.AddWithValue("@Narrative", object_dlinvoiceline.Narrative)
 								UpdateSqlCmd.Parameters.AddWithValue("@LedgerCode", object_dlinvoiceline.LedgerCode.ToString)
 								UpdateSqlCmd.Parameters.AddWithValue("@ServiceType", object_dlinvoiceline.ServiceType.ToString)
 								UpdateSqlCmd.Parameters.AddWithValue("@SourceType", object_dlinvoiceline.SourceType)
@@ -150,7 +150,7 @@ Partial Public Class DLInvoiceLineProxy
 								Else
 
 									UpdateSqlCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-									UpdateSqlCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DirectCast(object_dlinvoiceline, BaseModel).LastSyncDateTime))
+									UpdateSqlCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", object_dlinvoiceline.LastSyncDateTime))
 
 								End If
 
@@ -174,7 +174,7 @@ Partial Public Class DLInvoiceLineProxy
 								InsertSqlCmd.Parameters.Clear()
 
 								InsertSqlCmd.Parameters.AddWithValue("@TransLineID", object_dlinvoiceline.TransLineID.ToString)
-								InsertSqlCmd.Parameters.AddWithValue("@TransID", DirectCast(object_dlinvoiceline, LedgerTransactionModel).TransID.ToString)
+								InsertSqlCmd.Parameters.AddWithValue("@TransID", object_dlinvoiceline.TransID.ToString)
 								InsertSqlCmd.Parameters.AddWithValue("@TransLineNo", object_dlinvoiceline.TransLineNo)
 								InsertSqlCmd.Parameters.AddWithValue("@VATCode", object_dlinvoiceline.VATCode.ToString)
 								InsertSqlCmd.Parameters.AddWithValue("@VATRate", object_dlinvoiceline.VATRate)
@@ -197,7 +197,7 @@ Partial Public Class DLInvoiceLineProxy
 								InsertSqlCmd.Parameters.AddWithValue("@DeliveryCharge", object_dlinvoiceline.DeliveryCharge)
 								InsertSqlCmd.Parameters.AddWithValue("@GoodsValue", object_dlinvoiceline.GoodsValue)
 								InsertSqlCmd.Parameters.AddWithValue("@VATValue", object_dlinvoiceline.VATValue)
-								InsertSqlCmd.Parameters.AddWithValue("@Narrative", DirectCast(object_dlinvoiceline, LedgerTransactionModel).Narrative)
+								InsertSqlCmd.Parameters.AddWithValue("@Narrative", object_dlinvoiceline.Narrative)
 								InsertSqlCmd.Parameters.AddWithValue("@LedgerCode", object_dlinvoiceline.LedgerCode.ToString)
 								InsertSqlCmd.Parameters.AddWithValue("@ServiceType", object_dlinvoiceline.ServiceType.ToString)
 								InsertSqlCmd.Parameters.AddWithValue("@SourceType", object_dlinvoiceline.SourceType)
@@ -215,7 +215,7 @@ Partial Public Class DLInvoiceLineProxy
 								Else
 
 									InsertSqlCmd.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-									InsertSqlCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DirectCast(object_dlinvoiceline, BaseModel).LastSyncDateTime))
+									InsertSqlCmd.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", object_dlinvoiceline.LastSyncDateTime))
 
 								End If
 

@@ -218,7 +218,7 @@ Public Async Function UpdateRepairerModelAsync(RepairerModel As RepairerModel) a
 	' Change tracking is reset only on success, so a failed update keeps the model marked as
 	' changed for a retry.
 	If retVal.Success = True Then
-		DirectCast(RepairerModel, BaseModel).AcceptAllChanges()
+		RepairerModel.AcceptAllChanges()
     End If
     Return retVal
 End Function
@@ -237,7 +237,7 @@ End Function
 			' can be resent with the same changes.
 			if retVal.Success = True Then
 				For Each m As RepairerModel In UpdateList
-					DirectCast(m, BaseModel).AcceptAllChanges()
+					m.AcceptAllChanges()
 				Next
 			End If
 			Return retVal

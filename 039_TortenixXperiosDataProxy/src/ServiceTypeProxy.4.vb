@@ -215,7 +215,7 @@ Partial Public Class ServiceTypeProxy
                                     ' local edit, so ModifiedDateTime is set to now and the last
                                     ' sync time is carried over from the model.
                                     SQLUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", System.DateTime.Now))
-                                    SQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DirectCast(ServiceTypeModel, BaseModel).LastSyncDateTime))
+                                    SQLUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ServiceTypeModel.LastSyncDateTime))
                                 End If
                                 ' The update touches only rows whose ServiceType equals the bound
                                 ' key, so it can affect only the row the check found.
@@ -332,7 +332,7 @@ Partial Public Class ServiceTypeProxy
                                     SQLInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", System.DateTime.Now))
                                 Else
                                     SQLInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", System.DateTime.Now))
-                                    SQLInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", DirectCast(ServiceTypeModel, BaseModel).LastSyncDateTime))
+                                    SQLInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", ServiceTypeModel.LastSyncDateTime))
                                 End If
                                 Await SQLInsert.ExecuteNonQueryAsync
                             Catch ex As Exception

@@ -322,7 +322,7 @@ Public Class VisionAssignmentProxy
                                     ucom.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     ucom.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    ucom.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", CType(model, BaseModel).LastSyncDateTime))
+                                    ucom.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
 
                                 Await ucom.ExecuteNonQueryAsync
@@ -358,7 +358,7 @@ Public Class VisionAssignmentProxy
                                     icom.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
                                 Else
                                     icom.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", Date.Now))
-                                    icom.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", CType(model, BaseModel).LastSyncDateTime))
+                                    icom.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm:ss.fff}", model.LastSyncDateTime))
                                 End If
 
                                 Await icom.ExecuteNonQueryAsync

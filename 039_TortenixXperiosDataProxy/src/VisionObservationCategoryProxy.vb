@@ -581,7 +581,7 @@ Public Class VisionObservationCategoryProxy
             If Result.Success Then
                 ' Only the models that were actually sent have their changes accepted.
                 For Each m As VisionObservationCategoryModel In sList
-                    CType(m, BaseModel).AcceptAllChanges()
+                    m.AcceptAllChanges()
                 Next
             End If
         Else
