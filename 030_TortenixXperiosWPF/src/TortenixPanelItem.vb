@@ -26,7 +26,7 @@ Public Class TortenixPanelItem
     End Property
     Private Shared Sub EnabledChanged(ByVal d As DependencyObject, ByVal e As DependencyPropertyChangedEventArgs)
         Dim ctl = CType(d, TortenixPanelItem)
-        ctl.OnEnabledChanged(CType(e.OldValue, Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum), DirectCast(ctl.Enabled, Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum))
+        ctl.OnEnabledChanged(CType(e.OldValue, Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum), ctl.Enabled)
     End Sub
     Protected Sub OnEnabledChanged(OldValue As Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum, NewValue As Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum)
         ' No layout update is requested before SetParent has run. Each change adds one one-shot subscription, so two
