@@ -161,8 +161,7 @@ Public Class AcademicYearTermProxy
     Public Async Function UpdateAcademicYearTermToSyncAsync(RecordInSync As Boolean, AcademicYearTermModel As AcademicYearTermModel) As Task(Of ServerReplyContext)
         ' The single model is wrapped in a list so both entry points share one upsert path and
         ' one transaction.
-        Dim rc = Await UpdateAcademicYearTermListToSyncAsync(RecordInSync, New List(Of AcademicYearTermModel) From {AcademicYearTermModel})
-        Return rc
+        Return Await UpdateAcademicYearTermListToSyncAsync(RecordInSync, New List(Of AcademicYearTermModel) From {AcademicYearTermModel})
     End Function
 
     Public Async Function UpdateAcademicYearTermListToSyncAsync(RecordInSync As Boolean, AcademicYearTermModels As List(Of AcademicYearTermModel)) As Task(Of ServerReplyContext)

@@ -411,14 +411,12 @@ Partial Public Class ActivityCancelReasonProxy : Inherits TortenixBaseProxy
             ' The Booleans are written as True or False in the query string. Offset and Take page
             ' through the list, up to 10000 rows by default.
             Dim urlParameters As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-            Dim result As ServerModelListReplyContext(Of ActivityCancelReasonModel) = Await GetModelListAsync(Of ActivityCancelReasonModel)("ActivityCancelReason/GetActivityCancelReasonModelList", urlParameters).ConfigureAwait(False)
-            Return result
+            Return Await GetModelListAsync(Of ActivityCancelReasonModel)("ActivityCancelReason/GetActivityCancelReasonModelList", urlParameters).ConfigureAwait(False)
         End Function
 
         Public Async Function GetActivityCancelReasonModelAsync(ActivityCancelReason As Guid) As Task(Of ServerModelReplyContext(Of ActivityCancelReasonModel))
             Dim urlParameters As String = $"ActivityCancelReason={ActivityCancelReason}"
-            Dim result As ServerModelReplyContext(Of ActivityCancelReasonModel) = Await GetModelAsync(Of ActivityCancelReasonModel)("ActivityCancelReason", urlParameters).ConfigureAwait(False)
-            Return result
+            Return Await GetModelAsync(Of ActivityCancelReasonModel)("ActivityCancelReason", urlParameters).ConfigureAwait(False)
         End Function
 
         Public Async Function UpdateActivityCancelReasonModelAsync(ActivityCancelReasonModel As ActivityCancelReasonModel) As Task(Of ServerReplyContext)
@@ -453,15 +451,13 @@ Partial Public Class ActivityCancelReasonProxy : Inherits TortenixBaseProxy
 
         Public Async Function GetActivityCancelReasonToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As Core.DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of ActivityCancelReasonModel))
             ' Offset and Take page the records changed since LastSyncDateTime.
-            Dim res As ServerLKModelListReplyContext(Of ActivityCancelReasonModel) = Await GetToSyncAsync(Of ActivityCancelReasonModel)("ActivityCancelReason", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-            Return res
+            Return Await GetToSyncAsync(Of ActivityCancelReasonModel)("ActivityCancelReason", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
         End Function
 
         Public Async Function UpdateActivityCancelReasonToSyncAsync(RecordInSync As Boolean, ActivityCancelReasonModel As ActivityCancelReasonModel) As Task(Of ServerReplyContext)
             ' A single model goes through the list method, so it gets the same transaction and the
             ' same insert-or-update rules.
-            Dim result As ServerReplyContext = Await UpdateActivityCancelReasonListToSyncAsync(RecordInSync, New List(Of ActivityCancelReasonModel) From {ActivityCancelReasonModel})
-            Return result
+            Return Await UpdateActivityCancelReasonListToSyncAsync(RecordInSync, New List(Of ActivityCancelReasonModel) From {ActivityCancelReasonModel})
         End Function
 
     End Class

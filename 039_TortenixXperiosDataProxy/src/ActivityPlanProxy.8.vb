@@ -15,8 +15,7 @@ Partial Public Class ActivityPlanProxy
         Dim TableName As String = If(UseMasterDatabase, "tblActivityPlanMaster", "tblActivityPlan")
         ' The Guid is written in its hyphenated form inside single quotes. The column is qualified
         ' with the table name chosen above.
-        Dim LookupResponse = Await Me.ActivityPlanLookupAsync($"{TableName}.GroupID = '{GroupID}'")
-        Return LookupResponse
+        Return Await Me.ActivityPlanLookupAsync($"{TableName}.GroupID = '{GroupID}'")
     End Function
 
     ''' <summary>
@@ -28,8 +27,7 @@ Partial Public Class ActivityPlanProxy
         ' culture is.
         Dim Query As String = String.Format("VenueID={0}&ServiceType={1}&Activity={2}&TuitionStartDate={3}", VenueID, ServiceType, Activity, TuitionStartDate.ToUniversalTime().ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"))
         ' Guids need no escaping here because their text holds only hex digits and hyphens.
-        Dim ReturnedData = Await Me.GetModelListAsync(Of ActivityPlan_SelectByVenueActivityServiceTypeDateModel)("ActivityPlan/SelectByVenueActivityServiceTypeDate", Query).ConfigureAwait(False)
-        Return ReturnedData
+        Return Await Me.GetModelListAsync(Of ActivityPlan_SelectByVenueActivityServiceTypeDateModel)("ActivityPlan/SelectByVenueActivityServiceTypeDate", Query).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -38,8 +36,7 @@ Partial Public Class ActivityPlanProxy
     ''' <param name="LedgerCode">Ledger Code</param>
     Public Async Function ActivityPlanLookupByLedgerCodeAsync(LedgerCode As Guid) As Task(Of ServerLKModelListReplyContext(Of LKActivityPlanModel))
         Dim TableName As String = If(UseMasterDatabase, "tblActivityPlanMaster", "tblActivityPlan")
-        Dim LookupResponse = Await Me.ActivityPlanLookupAsync($"{TableName}.LedgerCode = '{LedgerCode}'")
-        Return LookupResponse
+        Return Await Me.ActivityPlanLookupAsync($"{TableName}.LedgerCode = '{LedgerCode}'")
     End Function
 
     ''' <summary>
@@ -48,8 +45,7 @@ Partial Public Class ActivityPlanProxy
     ''' <param name="ServiceType">Service Type</param>
     Public Async Function ActivityPlanLookupByServiceTypeAsync(ServiceType As Guid) As Task(Of ServerLKModelListReplyContext(Of LKActivityPlanModel))
         Dim TableName As String = If(UseMasterDatabase, "tblActivityPlanMaster", "tblActivityPlan")
-        Dim LookupResponse = Await Me.ActivityPlanLookupAsync($"{TableName}.ServiceType = '{ServiceType}'")
-        Return LookupResponse
+        Return Await Me.ActivityPlanLookupAsync($"{TableName}.ServiceType = '{ServiceType}'")
     End Function
 
     ''' <summary>
@@ -58,8 +54,7 @@ Partial Public Class ActivityPlanProxy
     ''' <param name="VATCode">VAT Code</param>
     Public Async Function ActivityPlanLookupByVATCodeAsync(VATCode As Guid) As Task(Of ServerLKModelListReplyContext(Of LKActivityPlanModel))
         Dim TableName As String = If(UseMasterDatabase, "tblActivityPlanMaster", "tblActivityPlan")
-        Dim LookupResponse = Await Me.ActivityPlanLookupAsync($"{TableName}.VATCode = '{VATCode}'")
-        Return LookupResponse
+        Return Await Me.ActivityPlanLookupAsync($"{TableName}.VATCode = '{VATCode}'")
     End Function
 
 #End Region
@@ -69,8 +64,7 @@ Partial Public Class ActivityPlanProxy
     Public Async Function ProcessPupilProgressionAsync(InTestMode As Boolean) As Task(Of ServerReplyContext)
         ' Boolean interpolation yields "True" or "False", capitalised.
         Dim Query As String = $"InTestMode={InTestMode}"
-        Dim ReturnInfo = Await Me.PostAsync("ActivityPlan/ProcessPupilProgression", Query).ConfigureAwait(False)
-        Return ReturnInfo
+        Return Await Me.PostAsync("ActivityPlan/ProcessPupilProgression", Query).ConfigureAwait(False)
     End Function
 
 #End Region

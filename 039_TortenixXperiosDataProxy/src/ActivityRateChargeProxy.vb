@@ -122,8 +122,7 @@ Partial Public Class ActivityRateChargeProxy
             TableName &= "Master"
         End If
 
-        Dim str As String = "Select * from " & TableName & ""
-        Return str
+        Return "Select * from " & TableName & ""
 
     End Function
 

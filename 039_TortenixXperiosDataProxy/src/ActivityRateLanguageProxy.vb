@@ -104,8 +104,7 @@ Public Class ActivityRateLanguageProxy
 
     Async Function SelectByActivityRateLanguageAsync(ActivityRate As Guid, LanguageID As Guid) As Task(Of ServerModelListReplyContext(Of ActivityRateLanguage_SelectByActivityRateLanguageModel))
         Dim urlParameters As String = $"ActivityRate={ActivityRate}&LanguageID={LanguageID}"
-        Dim reply = Await GetModelListAsync(Of ActivityRateLanguage_SelectByActivityRateLanguageModel)("ActivityRateLanguage/SelectByActivityRateLanguage", urlParameters).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of ActivityRateLanguage_SelectByActivityRateLanguageModel)("ActivityRateLanguage/SelectByActivityRateLanguage", urlParameters).ConfigureAwait(False)
     End Function
 
 #Region "Sync"
@@ -395,15 +394,13 @@ Public Class ActivityRateLanguageProxy
 
     Public Async Function ActivityRateLanguageLookupByActivityRateAsync(ActivityRate As Guid) As Task(Of ServerLKModelListReplyContext(Of LKActivityRateLanguageModel))
         Dim TableName As String = If(UseMasterDatabase, "tblActivityRateLanguageMaster", "tblActivityRateLanguage")
-        Dim lR As ServerLKModelListReplyContext(Of LKActivityRateLanguageModel) = Await ActivityRateLanguageLookupAsync(String.Format("{0}.ActivityRate = '{1}'", TableName, ActivityRate))
-        Return lR
+        Return Await ActivityRateLanguageLookupAsync(String.Format("{0}.ActivityRate = '{1}'", TableName, ActivityRate))
     End Function
 
 
     Public Async Function ActivityRateLanguageLookupByLanguageAsync(Language As Guid) As Task(Of ServerLKModelListReplyContext(Of LKActivityRateLanguageModel))
         Dim TableName As String = If(UseMasterDatabase, "tblActivityRateLanguageMaster", "tblActivityRateLanguage")
-        Dim lR As ServerLKModelListReplyContext(Of LKActivityRateLanguageModel) = Await ActivityRateLanguageLookupAsync(String.Format("{0}.Language = '{1}'", TableName, Language))
-        Return lR
+        Return Await ActivityRateLanguageLookupAsync(String.Format("{0}.Language = '{1}'", TableName, Language))
     End Function
 
 
@@ -413,26 +410,22 @@ Public Class ActivityRateLanguageProxy
     ''' </summary>
     Public Async Function GetActivityRateLanguageModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of ActivityRateLanguageModel))
         Dim urlParameters As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim reply = Await GetModelListAsync(Of ActivityRateLanguageModel)("ActivityRateLanguage/GetActivityRateLanguageModelList", urlParameters).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of ActivityRateLanguageModel)("ActivityRateLanguage/GetActivityRateLanguageModelList", urlParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetActivityRateLanguageModelAsync(ActivityRateLanguage As Guid) As Task(Of ServerModelReplyContext(Of ActivityRateLanguageModel))
         Dim urlParameters As String = $"ActivityRateLanguage={ActivityRateLanguage}"
-        Dim reply = Await GetModelAsync(Of ActivityRateLanguageModel)("ActivityRateLanguage", urlParameters).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelAsync(Of ActivityRateLanguageModel)("ActivityRateLanguage", urlParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetActivityRateLanguageModelListByActivityRateAsync(ActivityRate As Guid) As Task(Of ServerModelListReplyContext(Of ActivityRateLanguageModel))
         Dim urlParameters As String = $"ActivityRate={ActivityRate}"
-        Dim reply = Await GetModelListAsync(Of ActivityRateLanguageModel)("ActivityRateLanguage/GetActivityRateLanguageModelListByActivityRate", urlParameters).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of ActivityRateLanguageModel)("ActivityRateLanguage/GetActivityRateLanguageModelListByActivityRate", urlParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetActivityRateLanguageModelListByLanguageAsync(Language As Guid) As Task(Of ServerModelListReplyContext(Of ActivityRateLanguageModel))
         Dim urlParameters As String = $"Language={Language}"
-        Dim reply = Await GetModelListAsync(Of ActivityRateLanguageModel)("ActivityRateLanguage/GetActivityRateLanguageModelListByLanguage", urlParameters).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of ActivityRateLanguageModel)("ActivityRateLanguage/GetActivityRateLanguageModelListByLanguage", urlParameters).ConfigureAwait(False)
     End Function
 
 

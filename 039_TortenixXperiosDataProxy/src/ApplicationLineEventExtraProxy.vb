@@ -32,26 +32,22 @@ Public Class ApplicationLineEventExtraProxy
     ''' </summary>
     Public Async Function GetApplicationLineEventExtraModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of ApplicationLineEventExtraModel))
         Dim querystr = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim mr = Await Me.GetModelListAsync(Of ApplicationLineEventExtraModel)("ApplicationLineEventExtra/GetApplicationLineEventExtraModelList", querystr).ConfigureAwait(False)
-        Return mr
+        Return Await Me.GetModelListAsync(Of ApplicationLineEventExtraModel)("ApplicationLineEventExtra/GetApplicationLineEventExtraModelList", querystr).ConfigureAwait(False)
     End Function
 
     Public Async Function GetApplicationLineEventExtraModelAsync(ApplicationLineEventExtra As Guid) As Task(Of ServerModelReplyContext(Of ApplicationLineEventExtraModel))
         Dim querystr = $"ApplicationLineEventExtra={ApplicationLineEventExtra}"
-        Dim mr = Await Me.GetModelAsync(Of ApplicationLineEventExtraModel)("ApplicationLineEventExtra", querystr).ConfigureAwait(False)
-        Return mr
+        Return Await Me.GetModelAsync(Of ApplicationLineEventExtraModel)("ApplicationLineEventExtra", querystr).ConfigureAwait(False)
     End Function
 
     Public Async Function GetApplicationLineEventExtraModelListByEventExtraAsync(EventExtra As Guid) As Task(Of ServerModelListReplyContext(Of ApplicationLineEventExtraModel))
         Dim querystr = $"EventExtra={EventExtra}"
-        Dim mr = Await Me.GetModelListAsync(Of ApplicationLineEventExtraModel)("ApplicationLineEventExtra/GetApplicationLineEventExtraModelListByEventExtra", querystr).ConfigureAwait(False)
-        Return mr
+        Return Await Me.GetModelListAsync(Of ApplicationLineEventExtraModel)("ApplicationLineEventExtra/GetApplicationLineEventExtraModelListByEventExtra", querystr).ConfigureAwait(False)
     End Function
 
     Public Async Function GetApplicationLineEventExtraModelListByApplicationLineAsync(ApplicationLine As Guid) As Task(Of ServerModelListReplyContext(Of ApplicationLineEventExtraModel))
         Dim querystr = $"ApplicationLine={ApplicationLine}"
-        Dim mr = Await Me.GetModelListAsync(Of ApplicationLineEventExtraModel)("ApplicationLineEventExtra/GetApplicationLineEventExtraModelListByApplicationLine", querystr).ConfigureAwait(False)
-        Return mr
+        Return Await Me.GetModelListAsync(Of ApplicationLineEventExtraModel)("ApplicationLineEventExtra/GetApplicationLineEventExtraModelListByApplicationLine", querystr).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateApplicationLineEventExtraModelAsync(ApplicationLineEventExtraModel As ApplicationLineEventExtraModel) As Task(Of ServerReplyContext)

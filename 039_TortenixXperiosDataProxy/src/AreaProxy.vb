@@ -352,14 +352,12 @@ Public Class AreaProxy
 	Public Async Function GetAreaModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of AreaModel))
 		' Take defaults to 10000 records per request, with Offset paging through larger sets.
 		Dim vParameters = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-		Dim vReply = Await Me.GetModelListAsync(Of AreaModel)("Area/GetAreaModelList", vParameters).ConfigureAwait(False)
-		Return vReply
+		Return Await Me.GetModelListAsync(Of AreaModel)("Area/GetAreaModelList", vParameters).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetAreaModelAsync(Area As Guid) As Task(Of ServerModelReplyContext(Of AreaModel))
 		Dim vParameters = $"Area={Area}"
-		Dim vReply = Await Me.GetModelAsync(Of AreaModel)("Area", vParameters).ConfigureAwait(False)
-		Return vReply
+		Return Await Me.GetModelAsync(Of AreaModel)("Area", vParameters).ConfigureAwait(False)
 	End Function
 
 	Public Async Function UpdateAreaModelAsync(AreaModel As AreaModel) As Task(Of ServerReplyContext)
@@ -395,14 +393,12 @@ Public Class AreaProxy
 	End Function
 
 	Public Async Function GetAreaToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As System.Guid, Owner As System.Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of AreaModel))
-		Dim vReply = Await Me.GetToSyncAsync(Of AreaModel)("Area", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-		Return vReply
+		Return Await Me.GetToSyncAsync(Of AreaModel)("Area", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
 	End Function
 
 	Public Async Function UpdateAreaToSyncAsync(RecordInSync As Boolean, AreaModel As AreaModel) As Task(Of ServerReplyContext)
 		' A single model goes through the list path, so it gets the same transaction and failure
 		' behaviour.
-		Dim vReply = Await Me.UpdateAreaListToSyncAsync(RecordInSync, New List(Of AreaModel) From {AreaModel})
-		Return vReply
+		Return Await Me.UpdateAreaListToSyncAsync(RecordInSync, New List(Of AreaModel) From {AreaModel})
 	End Function
 End Class

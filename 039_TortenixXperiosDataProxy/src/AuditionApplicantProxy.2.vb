@@ -15,8 +15,7 @@ Partial Public Class AuditionApplicantProxy
         Dim PostData As String = String.Format("DiscountCodeID={0}&AuditionApplicantDependantsMask={1}", DiscountCodeID, AuditionApplicantDependantsMask)
         ' ConfigureAwait(False) lets the rest of this method run off the caller's synchronization
         ' context, so a caller blocking on this task from a UI thread does not wait on itself.
-        Dim Reply = Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByDiscountCodeID", PostData).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByDiscountCodeID", PostData).ConfigureAwait(False)
 
     End Function
 
@@ -27,40 +26,35 @@ Partial Public Class AuditionApplicantProxy
     Public Async Function GetAuditionApplicantModelListByInvoiceTransIDAsync(InvoiceTransID As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
 
         Dim PostData As String = String.Format("InvoiceTransID={0}&AuditionApplicantDependantsMask={1}", InvoiceTransID, AuditionApplicantDependantsMask)
-        Dim Reply = Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByInvoiceTransID", PostData).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByInvoiceTransID", PostData).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetAuditionApplicantModelListByInterestSourceAsync(InterestSource As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
 
         Dim PostData As String = String.Format("InterestSource={0}&AuditionApplicantDependantsMask={1}", InterestSource, AuditionApplicantDependantsMask)
-        Dim Reply = Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByInterestSource", PostData).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByInterestSource", PostData).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetAuditionApplicantModelListByLeaveReasonAsync(LeaveReason As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
 
         Dim PostData As String = String.Format("LeaveReason={0}&AuditionApplicantDependantsMask={1}", LeaveReason, AuditionApplicantDependantsMask)
-        Dim Reply = Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByLeaveReason", PostData).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByLeaveReason", PostData).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetAuditionApplicantModelListByAdditionalInformationFormAsync(AdditionalInformationForm As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
 
         Dim PostData As String = String.Format("AdditionalInformationForm={0}&AuditionApplicantDependantsMask={1}", AdditionalInformationForm, AuditionApplicantDependantsMask)
-        Dim Reply = Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByAdditionalInformationForm", PostData).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByAdditionalInformationForm", PostData).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetAuditionApplicantModelListByPupilIDAsync(PupilID As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
 
         Dim PostData As String = String.Format("PupilID={0}&AuditionApplicantDependantsMask={1}", PupilID, AuditionApplicantDependantsMask)
-        Dim Reply = Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByPupilID", PostData).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByPupilID", PostData).ConfigureAwait(False)
 
     End Function
 

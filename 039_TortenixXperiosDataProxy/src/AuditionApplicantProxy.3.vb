@@ -14,14 +14,12 @@ Partial Public Class AuditionApplicantProxy
         Dim subpath As String = $"Remission={Remission}&AuditionApplicantDependantsMask={AuditionApplicantDependantsMask}"
         ' With ConfigureAwait(False), the rest of this method does not resume on the caller's
         ' synchronization context.
-        Dim reply As ServerModelListReplyContext(Of AuditionApplicantModel) = Await Me.GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByRemission", subpath).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByRemission", subpath).ConfigureAwait(False)
     End Function
 
     Public Async Function GetAuditionApplicantModelListBySubsidyAsync(Subsidy As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
         Dim subpath As String = $"Subsidy={Subsidy}&AuditionApplicantDependantsMask={AuditionApplicantDependantsMask}"
-        Dim reply As ServerModelListReplyContext(Of AuditionApplicantModel) = Await Me.GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListBySubsidy", subpath).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListBySubsidy", subpath).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -30,14 +28,12 @@ Partial Public Class AuditionApplicantProxy
     ''' </summary>
     Public Async Function SelectForOfferAsync(AuditionApplicant As Guid) As Task(Of ServerModelListReplyContext(Of AuditionApplicant_SelectForOfferModel))
         Dim subpath As String = $"AuditionApplicant={AuditionApplicant}"
-        Dim reply As ServerModelListReplyContext(Of AuditionApplicant_SelectForOfferModel) = Await Me.GetModelListAsync(Of AuditionApplicant_SelectForOfferModel)("AuditionApplicant/SelectForOffer", subpath).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of AuditionApplicant_SelectForOfferModel)("AuditionApplicant/SelectForOffer", subpath).ConfigureAwait(False)
     End Function
 
     Public Async Function GetAuditionApplicantModelListByVATCodeAsync(VATCode As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
         Dim subpath As String = $"VATCode={VATCode}&AuditionApplicantDependantsMask={AuditionApplicantDependantsMask}"
-        Dim reply As ServerModelListReplyContext(Of AuditionApplicantModel) = Await Me.GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByVATCode", subpath).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByVATCode", subpath).ConfigureAwait(False)
     End Function
 
     Public Async Function GetAuditionApplicantModelListByInvoiceTransIDAuditionAsync(InvoiceTransID As Guid?, Audition As Guid, AuditionApplicantDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of AuditionApplicantModel))
@@ -45,8 +41,7 @@ Partial Public Class AuditionApplicantProxy
         ' "InvoiceTransID=" with no value rather than omitting the parameter.
         Dim subpath As String = $"InvoiceTransID={InvoiceTransID}&Audition={Audition}&AuditionApplicantDependantsMask={AuditionApplicantDependantsMask}"
 
-        Dim Reply As ServerModelListReplyContext(Of AuditionApplicantModel) = Await Me.GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByInvoiceTransIDAudition", subpath).ConfigureAwait(False)
-        Return Reply
+        Return Await Me.GetModelListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantModelListByInvoiceTransIDAudition", subpath).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateAuditionApplicantModelAsync(AuditionApplicantModel As AuditionApplicantModel) As Task(Of ServerReplyContext)

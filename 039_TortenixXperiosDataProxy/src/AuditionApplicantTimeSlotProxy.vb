@@ -125,8 +125,7 @@ Public Class AuditionApplicantTimeSlotProxy
         ' Both dates are converted to UTC and sent as ISO 8601 text with milliseconds and a
         ' literal Z. A Date of Unspecified kind is treated as local time by ToUniversalTime.
         Dim parameters = $"PupilID={PupilID}&StartDate={StartDate.ToUniversalTime().ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}&UptoDate={UptoDate.ToUniversalTime().ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}"
-        Dim objReply = Await GetModelListAsync(Of AuditionApplicantTimeSlot_SelectTimeSlotsByDateRangeModel)("AuditionApplicantTimeSlot/SelectTimeSlotsByDateRange", parameters).ConfigureAwait(False)
-        Return objReply
+        Return Await GetModelListAsync(Of AuditionApplicantTimeSlot_SelectTimeSlotsByDateRangeModel)("AuditionApplicantTimeSlot/SelectTimeSlotsByDateRange", parameters).ConfigureAwait(False)
     End Function
 #End Region
 

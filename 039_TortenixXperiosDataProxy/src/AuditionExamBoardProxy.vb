@@ -528,8 +528,7 @@ Public Class AuditionExamBoardProxy
         ' Paging is by Offset and Take, with Take defaulting to 10000 rows per call. Larger sets
         ' need repeated calls with a rising Offset.
         Dim QueryParams As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim rc = Await GetModelListAsync(Of AuditionExamBoardModel)("AuditionExamBoard/GetAuditionExamBoardModelList", QueryParams).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of AuditionExamBoardModel)("AuditionExamBoard/GetAuditionExamBoardModelList", QueryParams).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -540,8 +539,7 @@ Public Class AuditionExamBoardProxy
     ''' <remarks></remarks>
     Public Async Function GetAuditionExamBoardModelAsync(AuditionExamBoard As Guid) As Task(Of ServerModelReplyContext(Of AuditionExamBoardModel))
         Dim QueryParams As String = $"AuditionExamBoard={AuditionExamBoard}"
-        Dim rc = Await GetModelAsync(Of AuditionExamBoardModel)("AuditionExamBoard", QueryParams).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelAsync(Of AuditionExamBoardModel)("AuditionExamBoard", QueryParams).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -552,8 +550,7 @@ Public Class AuditionExamBoardProxy
     ''' <remarks></remarks>
     Public Async Function GetAuditionExamBoardModelListByAuditionAsync(Audition As Guid) As Task(Of ServerModelListReplyContext(Of AuditionExamBoardModel))
         Dim QueryParams As String = $"Audition={Audition}"
-        Dim rc = Await GetModelListAsync(Of AuditionExamBoardModel)("AuditionExamBoard/GetAuditionExamBoardModelListByAudition", QueryParams).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of AuditionExamBoardModel)("AuditionExamBoard/GetAuditionExamBoardModelListByAudition", QueryParams).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -564,8 +561,7 @@ Public Class AuditionExamBoardProxy
     ''' <remarks></remarks>
     Public Async Function GetAuditionExamBoardModelListByExamBoardAsync(ExamBoard As Guid) As Task(Of ServerModelListReplyContext(Of AuditionExamBoardModel))
         Dim QueryParams As String = $"ExamBoard={ExamBoard}"
-        Dim rc = Await GetModelListAsync(Of AuditionExamBoardModel)("AuditionExamBoard/GetAuditionExamBoardModelListByExamBoard", QueryParams).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of AuditionExamBoardModel)("AuditionExamBoard/GetAuditionExamBoardModelListByExamBoard", QueryParams).ConfigureAwait(False)
     End Function
 
 

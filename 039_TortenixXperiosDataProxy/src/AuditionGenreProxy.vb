@@ -98,8 +98,7 @@ Public Class AuditionGenreProxy
             tableName = tableName & "Master"
         End If
 
-        Dim SQL As String = "Select * from " & tableName & ""
-        Return SQL
+        Return "Select * from " & tableName & ""
     End Function
     Public Async Function UpdateAuditionGenreToSyncAsync(ByVal RecordInSync As Boolean, AuditionGenreModel As AuditionGenreModel) As Task(Of ServerReplyContext)
         Return Await UpdateAuditionGenreListToSyncAsync(RecordInSync, New List(Of AuditionGenreModel) From {AuditionGenreModel})
@@ -366,13 +365,11 @@ Public Class AuditionGenreProxy
     End Function
     Public Async Function AuditionGenreLookupByAuditionAsync(Audition As Guid) As Task(Of ServerLKModelListReplyContext(Of LKAuditionGenreModel))
         Dim tableName As String = If(Me.UseMasterDatabase, "tblAuditionGenreMaster", "tblAuditionGenre")
-        Dim auditionGenreLKRpl As ServerLKModelListReplyContext(Of LKAuditionGenreModel) = Await Me.AuditionGenreLookupAsync($"{tableName}.Audition = '{Audition}'")
-        Return auditionGenreLKRpl
+        Return Await Me.AuditionGenreLookupAsync($"{tableName}.Audition = '{Audition}'")
     End Function
     Public Async Function AuditionGenreLookupByGenreAsync(Genre As Guid) As Task(Of ServerLKModelListReplyContext(Of LKAuditionGenreModel))
         Dim tableName As String = If(Me.UseMasterDatabase, "tblAuditionGenreMaster", "tblAuditionGenre")
-        Dim auditionGenreLKRpl As ServerLKModelListReplyContext(Of LKAuditionGenreModel) = Await Me.AuditionGenreLookupAsync($"{tableName}.Genre = '{Genre}'")
-        Return auditionGenreLKRpl
+        Return Await Me.AuditionGenreLookupAsync($"{tableName}.Genre = '{Genre}'")
     End Function
     ''' <summary>
     ''' Despite its name, rqstJSON is a query string. Take defaults to 10000 rows per page
@@ -380,24 +377,20 @@ Public Class AuditionGenreProxy
     ''' </summary>
     Public Async Function GetAuditionGenreModelListAsync(Optional ByVal IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of AuditionGenreModel))
         Dim rqstJSON As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim rpl As ServerModelListReplyContext(Of AuditionGenreModel) = Await Me.GetModelListAsync(Of AuditionGenreModel)("AuditionGenre/GetAuditionGenreModelList", rqstJSON).ConfigureAwait(False)
-        Return rpl
+        Return Await Me.GetModelListAsync(Of AuditionGenreModel)("AuditionGenre/GetAuditionGenreModelList", rqstJSON).ConfigureAwait(False)
     End Function
     Public Async Function GetAuditionGenreModelAsync(AuditionGenre As Guid) As Task(Of ServerModelReplyContext(Of AuditionGenreModel))
         Dim rqstJSON As String = $"AuditionGenre={AuditionGenre}"
         ' Single-item fetch goes to the base AuditionGenre route, keyed by the GUID.
-        Dim rpl As ServerModelReplyContext(Of AuditionGenreModel) = Await Me.GetModelAsync(Of AuditionGenreModel)("AuditionGenre", rqstJSON).ConfigureAwait(False)
-        Return rpl
+        Return Await Me.GetModelAsync(Of AuditionGenreModel)("AuditionGenre", rqstJSON).ConfigureAwait(False)
     End Function
     Public Async Function GetAuditionGenreModelListByAuditionAsync(Audition As Guid) As Task(Of ServerModelListReplyContext(Of AuditionGenreModel))
         Dim rqstJSON As String = $"Audition={Audition}"
-        Dim rpl As ServerModelListReplyContext(Of AuditionGenreModel) = Await Me.GetModelListAsync(Of AuditionGenreModel)("AuditionGenre/GetAuditionGenreModelListByAudition", rqstJSON).ConfigureAwait(False)
-        Return rpl
+        Return Await Me.GetModelListAsync(Of AuditionGenreModel)("AuditionGenre/GetAuditionGenreModelListByAudition", rqstJSON).ConfigureAwait(False)
     End Function
     Public Async Function GetAuditionGenreModelListByGenreAsync(Genre As Guid) As Task(Of ServerModelListReplyContext(Of AuditionGenreModel))
         Dim rqstJSON As String = $"Genre={Genre}"
-        Dim rpl As ServerModelListReplyContext(Of AuditionGenreModel) = Await Me.GetModelListAsync(Of AuditionGenreModel)("AuditionGenre/GetAuditionGenreModelListByGenre", rqstJSON).ConfigureAwait(False)
-        Return rpl
+        Return Await Me.GetModelListAsync(Of AuditionGenreModel)("AuditionGenre/GetAuditionGenreModelListByGenre", rqstJSON).ConfigureAwait(False)
     End Function
     Public Async Function UpdateAuditionGenreModelAsync(AuditionGenreModel As AuditionGenreModel) As Task(Of ServerReplyContext)
         Dim rpl As ServerReplyContext = Await Me.UpdateModelAsync(Of AuditionGenreModel)("AuditionGenre", AuditionGenreModel).ConfigureAwait(False)
@@ -429,7 +422,6 @@ Public Class AuditionGenreProxy
     ''' scoped by CustomerID, Owner and SyncSplitMode.
     ''' </summary>
     Public Async Function GetAuditionGenreToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of AuditionGenreModel))
-        Dim rpl As ServerLKModelListReplyContext(Of AuditionGenreModel) = Await Me.GetToSyncAsync(Of AuditionGenreModel)("AuditionGenre", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return rpl
+        Return Await Me.GetToSyncAsync(Of AuditionGenreModel)("AuditionGenre", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 End Class

@@ -610,8 +610,7 @@ Partial Public Class AuditionTimeSlotProxy
     Public Async Function GetAuditionTimeSlotModelAsync(ByVal AuditionTimeSlot As Guid) As Task(Of ServerModelReplyContext(Of AuditionTimeSlotModel))
 
         Dim Predicate As String = $"AuditionTimeSlot={AuditionTimeSlot}"
-        Dim result = Await GetModelAsync(Of AuditionTimeSlotModel)($"AuditionTimeSlot", Predicate).ConfigureAwait(False)
-        Return result
+        Return Await GetModelAsync(Of AuditionTimeSlotModel)($"AuditionTimeSlot", Predicate).ConfigureAwait(False)
 
     End Function
 

@@ -38,14 +38,12 @@ Partial Public Class BookingAuditionItemProxy
     Public Async Function GetBookingAuditionItemModelListByLearningDurationAsync(LearningDuration As Guid) As Task(Of ServerModelListReplyContext(Of BookingAuditionItemModel))
         ' A Guid interpolates in its default hyphenated 36-character form.
         Dim QueryStringData As String = $"LearningDuration={LearningDuration}"
-        Dim ReturnData = Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByLearningDuration", QueryStringData).ConfigureAwait(False)
-        Return ReturnData
+        Return Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByLearningDuration", QueryStringData).ConfigureAwait(False)
     End Function
 
     Public Async Function GetBookingAuditionItemModelListBySubjectAsync(Subject As Guid) As Task(Of ServerModelListReplyContext(Of BookingAuditionItemModel))
         Dim QueryStringData As String = $"Subject={Subject}"
-        Dim ReturnData = Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListBySubject", QueryStringData).ConfigureAwait(False)
-        Return ReturnData
+        Return Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListBySubject", QueryStringData).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateBookingAuditionItemModelAsync(BookingAuditionItemModel As BookingAuditionItemModel) As Task(Of ServerReplyContext)
@@ -86,39 +84,32 @@ Partial Public Class BookingAuditionItemProxy
         ' Booleans format as True or False. Offset and Take page the result, and Take defaults to
         ' 10000.
         Dim QueryStringData As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim ReturnData = Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelList", QueryStringData).ConfigureAwait(False)
-        Return ReturnData
+        Return Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelList", QueryStringData).ConfigureAwait(False)
     End Function
     Public Async Function GetBookingAuditionItemModelAsync(BookingAuditionItem As Guid) As Task(Of ServerModelReplyContext(Of BookingAuditionItemModel))
         Dim QueryStringData As String = $"BookingAuditionItem={BookingAuditionItem}"
         ' The single-item fetch uses the base route, unlike the list lookups, which append an
         ' action name.
-        Dim ReturnData = Await GetModelAsync(Of BookingAuditionItemModel)("BookingAuditionItem", QueryStringData).ConfigureAwait(False)
-        Return ReturnData
+        Return Await GetModelAsync(Of BookingAuditionItemModel)("BookingAuditionItem", QueryStringData).ConfigureAwait(False)
     End Function
     Public Async Function GetBookingAuditionItemModelListByBookingLineIDAsync(BookingLineID As Guid) As Task(Of ServerModelListReplyContext(Of BookingAuditionItemModel))
         Dim QueryStringData As String = $"BookingLineID={BookingLineID}"
-        Dim ReturnData = Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByBookingLineID", QueryStringData).ConfigureAwait(False)
-        Return ReturnData
+        Return Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByBookingLineID", QueryStringData).ConfigureAwait(False)
     End Function
     Public Async Function GetBookingAuditionItemModelListByExamBoardAsync(ExamBoard As Guid) As Task(Of ServerModelListReplyContext(Of BookingAuditionItemModel))
         Dim QueryStringData As String = $"ExamBoard={ExamBoard}"
-        Dim ReturnData = Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByExamBoard", QueryStringData).ConfigureAwait(False)
-        Return ReturnData
+        Return Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByExamBoard", QueryStringData).ConfigureAwait(False)
     End Function
     Public Async Function GetBookingAuditionItemModelListByExamBoardGradeAsync(ExamBoardGrade As Guid) As Task(Of ServerModelListReplyContext(Of BookingAuditionItemModel))
         Dim QueryStringData As String = $"ExamBoardGrade={ExamBoardGrade}"
-        Dim ReturnData = Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByExamBoardGrade", QueryStringData).ConfigureAwait(False)
-        Return ReturnData
+        Return Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByExamBoardGrade", QueryStringData).ConfigureAwait(False)
     End Function
     Public Async Function GetBookingAuditionItemModelListByExamBoardGradeCurrentEstimateAsync(ExamBoardGradeCurrentEstimate As Guid) As Task(Of ServerModelListReplyContext(Of BookingAuditionItemModel))
         Dim QueryStringData As String = $"ExamBoardGradeCurrentEstimate={ExamBoardGradeCurrentEstimate}"
-        Dim ReturnData = Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByExamBoardGradeCurrentEstimate", QueryStringData).ConfigureAwait(False)
-        Return ReturnData
+        Return Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByExamBoardGradeCurrentEstimate", QueryStringData).ConfigureAwait(False)
     End Function
     Public Async Function GetBookingAuditionItemModelListByGenreAsync(Genre As Guid) As Task(Of ServerModelListReplyContext(Of BookingAuditionItemModel))
         Dim QueryStringData As String = $"Genre={Genre}"
-        Dim ReturnData = Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByGenre", QueryStringData).ConfigureAwait(False)
-        Return ReturnData
+        Return Await GetModelListAsync(Of BookingAuditionItemModel)("BookingAuditionItem/GetBookingAuditionItemModelListByGenre", QueryStringData).ConfigureAwait(False)
     End Function
 End Class

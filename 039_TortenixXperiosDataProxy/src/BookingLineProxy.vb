@@ -46,68 +46,57 @@ Public Class BookingLineProxy
         Dim args As String = $"Bursary2={Bursary2}"
         ' ConfigureAwait(False) lets the continuation run on any thread. Nothing after the
         ' await touches caller context, so this is safe to keep.
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByBursary2", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByBursary2", args).ConfigureAwait(False)
     End Function
 
     Public Async Function GetBookingLineModelListByExamCentreAsync(ExamCentre As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
         Dim args As String = $"ExamCentre={ExamCentre}"
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByExamCentre", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByExamCentre", args).ConfigureAwait(False)
     End Function
 
     Public Async Function GetBookingLineModelListByExamBoardGradeAsync(ExamBoardGrade As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
         Dim args As String = $"ExamBoardGrade={ExamBoardGrade}"
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByExamBoardGrade", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByExamBoardGrade", args).ConfigureAwait(False)
     End Function
 
     Public Async Function GetBookingLineModelListByExamSessionTimeSlotAsync(ExamSessionTimeSlot As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
         Dim args As String = $"ExamSessionTimeSlot={ExamSessionTimeSlot}"
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByExamSessionTimeSlot", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByExamSessionTimeSlot", args).ConfigureAwait(False)
     End Function
 
     Public Async Function GetBookingLineModelListByParentBookingLineIDAsync(ParentBookingLineID As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
         Dim args As String = $"ParentBookingLineID={ParentBookingLineID}"
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByParentBookingLineID", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByParentBookingLineID", args).ConfigureAwait(False)
     End Function
 
     Public Async Function GetBookingLineModelListByAdditionalInformationFormAsync(AdditionalInformationForm As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
         Dim args As String = $"AdditionalInformationForm={AdditionalInformationForm}"
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByAdditionalInformationForm", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByAdditionalInformationForm", args).ConfigureAwait(False)
     End Function
 
     Public Async Function GetBookingLineModelListByResourceGroupAsync(ResourceGroup As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
         Dim args As String = $"ResourceGroup={ResourceGroup}"
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByResourceGroup", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByResourceGroup", args).ConfigureAwait(False)
     End Function
 
     Public Async Function GetBookingLineModelListByServiceTypeAsync(ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
         Dim args As String = $"ServiceType={ServiceType}"
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByServiceType", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByServiceType", args).ConfigureAwait(False)
     End Function
 
     Public Async Function GetBookingLineModelListBySubjectAsync(Subject As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
         Dim args As String = $"Subject={Subject}"
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListBySubject", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListBySubject", args).ConfigureAwait(False)
     End Function
 
     Public Async Function GetBookingLineModelListByTransferedFromAsync(TransferedFrom As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
         Dim args As String = $"TransferedFrom={TransferedFrom}"
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByTransferedFrom", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByTransferedFrom", args).ConfigureAwait(False)
     End Function
 
     Public Async Function GetBookingLineModelListByVATCodeAsync(VATCode As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
         Dim args As String = $"VATCode={VATCode}"
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByVATCode", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByVATCode", args).ConfigureAwait(False)
     End Function
 
 #End Region
@@ -151,8 +140,7 @@ Public Class BookingLineProxy
     
     Public Async Function GetBookingLineModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
         Dim args As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelList", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelList", args).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -162,8 +150,7 @@ Public Class BookingLineProxy
         Dim args As String = $"BookingLineID={BookingLineID}"
         ' A single line is fetched from the bare BookingLine route, keyed by its ID, rather
         ' than from a named list action.
-        Dim reply = Await Me.GetModelAsync(Of BookingLineModel)("BookingLine", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelAsync(Of BookingLineModel)("BookingLine", args).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -171,20 +158,17 @@ Public Class BookingLineProxy
     ''' </summary>
     Public Async Function GetBookingLineModelListByAcademicYearAsync(AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
         Dim args As String = $"AcademicYear={AcademicYear}"
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByAcademicYear", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByAcademicYear", args).ConfigureAwait(False)
     End Function
 
     Public Async Function GetBookingLineModelListByActivityRateAsync(ActivityRate As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
         Dim args As String = $"ActivityRate={ActivityRate}"
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByActivityRate", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByActivityRate", args).ConfigureAwait(False)
     End Function
 
     Public Async Function GetBookingLineModelListByAuditionTimeSlotAsync(AuditionTimeSlot As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
         Dim args As String = $"AuditionTimeSlot={AuditionTimeSlot}"
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByAuditionTimeSlot", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByAuditionTimeSlot", args).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -193,14 +177,12 @@ Public Class BookingLineProxy
     ''' </summary>
     Public Async Function GetBookingLineModelListByBookingIDAsync(BookingID As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
         Dim args As String = $"BookingID={BookingID}"
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByBookingID", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByBookingID", args).ConfigureAwait(False)
     End Function
 
     Public Async Function GetBookingLineModelListByBursary1Async(Bursary1 As Guid) As Task(Of ServerModelListReplyContext(Of BookingLineModel))
         Dim args As String = $"Bursary1={Bursary1}"
-        Dim reply = Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByBursary1", args).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of BookingLineModel)("BookingLine/GetBookingLineModelListByBursary1", args).ConfigureAwait(False)
     End Function
 #End Region
 

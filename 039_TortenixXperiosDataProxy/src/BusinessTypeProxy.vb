@@ -126,8 +126,7 @@ Public Class BusinessTypeProxy
             tableName = tableName & "Master"
         End If
 
-        Dim sql As String = "Select * from " & tableName
-        Return sql
+        Return "Select * from " & tableName
 
     End Function
 
@@ -459,8 +458,7 @@ Public Class BusinessTypeProxy
         ' The options travel as a query string, and Boolean formats as True or False. Take
         ' caps a single page at 10000 records unless given.
         Dim predicate As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim replyContext = Await GetModelListAsync(Of Models.BusinessTypeModel)("BusinessType/GetBusinessTypeModelList", predicate).ConfigureAwait(False)
-        Return replyContext
+        Return Await GetModelListAsync(Of Models.BusinessTypeModel)("BusinessType/GetBusinessTypeModelList", predicate).ConfigureAwait(False)
 
     End Function
 
@@ -471,8 +469,7 @@ Public Class BusinessTypeProxy
 
         Dim predicate As String = String.Format("BusinessType={0}", BusinessType)
         ' The Guid is sent in its default text form as the BusinessType query value.
-        Dim replyContext = Await GetModelAsync(Of BusinessTypeModel)("BusinessType", predicate).ConfigureAwait(False)
-        Return replyContext
+        Return Await GetModelAsync(Of BusinessTypeModel)("BusinessType", predicate).ConfigureAwait(False)
 
     End Function
 

@@ -137,8 +137,7 @@ Public Class CardTransactionProxy
         ' Quoting the separators keeps ':' and '-' literal whatever the current culture's date
         ' and time separators are.
         Dim l_urlsuffixstring = String.Format($"FromPoint={{0}}", FromPoint.ToUniversalTime().ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"))
-        Dim l_response = Await Me.GetModelListAsync(Of CardTransaction_SelectTransactionsByTransDateModel)($"CardTransaction/SelectTransactionsByTransDate", l_urlsuffixstring).ConfigureAwait(False)
-        Return l_response
+        Return Await Me.GetModelListAsync(Of CardTransaction_SelectTransactionsByTransDateModel)($"CardTransaction/SelectTransactionsByTransDate", l_urlsuffixstring).ConfigureAwait(False)
     End Function
 
 
@@ -164,8 +163,7 @@ Public Class CardTransactionProxy
     ''' Pages through server records changed since LastSyncDateTime, using Offset and Take.
     ''' </summary>
     Public Async Function GetCardTransactionToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of CardTransactionModel))
-        Dim l_response = Await Me.GetToSyncAsync(Of CardTransactionModel)("CardTransaction", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return l_response
+        Return Await Me.GetToSyncAsync(Of CardTransactionModel)("CardTransaction", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -173,8 +171,7 @@ Public Class CardTransactionProxy
     ''' and timestamp rules.
     ''' </summary>
     Public Async Function UpdateCardTransactionToSyncAsync(RecordInSync As Boolean, CardTransactionModel As CardTransactionModel) As Task(Of ServerReplyContext)
-        Dim l_response = Await Me.UpdateCardTransactionListToSyncAsync(RecordInSync, New List(Of CardTransactionModel) From {CardTransactionModel})
-        Return l_response
+        Return Await Me.UpdateCardTransactionListToSyncAsync(RecordInSync, New List(Of CardTransactionModel) From {CardTransactionModel})
     End Function
 
     ''' <summary>
@@ -528,30 +525,25 @@ Public Class CardTransactionProxy
     ''' </summary>
     Public Async Function GetCardTransactionModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of CardTransactionModel))
         Dim l_urlsuffixstring = String.Format($"IncludeArchive={{0}}&Offset={{1}}&Take={{2}}", IncludeArchive, Offset, Take)
-        Dim l_response = Await Me.GetModelListAsync(Of CardTransactionModel)("CardTransaction/GetCardTransactionModelList", l_urlsuffixstring).ConfigureAwait(False)
-        Return l_response
+        Return Await Me.GetModelListAsync(Of CardTransactionModel)("CardTransaction/GetCardTransactionModelList", l_urlsuffixstring).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCardTransactionModelAsync(CardTransaction As Guid) As Task(Of ServerModelReplyContext(Of CardTransactionModel))
         Dim l_urlsuffixstring = String.Format($"CardTransaction={{0}}", CardTransaction)
-        Dim l_response = Await Me.GetModelAsync(Of CardTransactionModel)("CardTransaction", l_urlsuffixstring).ConfigureAwait(False)
-        Return l_response
+        Return Await Me.GetModelAsync(Of CardTransactionModel)("CardTransaction", l_urlsuffixstring).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCardTransactionModelListByParentCardTransactionAsync(ParentCardTransaction As Guid) As Task(Of ServerModelListReplyContext(Of CardTransactionModel))
         Dim l_urlsuffixstring = String.Format($"ParentCardTransaction={{0}}", ParentCardTransaction)
-        Dim l_response = Await Me.GetModelListAsync(Of CardTransactionModel)("CardTransaction/GetCardTransactionModelListByParentCardTransaction", l_urlsuffixstring).ConfigureAwait(False)
-        Return l_response
+        Return Await Me.GetModelListAsync(Of CardTransactionModel)("CardTransaction/GetCardTransactionModelListByParentCardTransaction", l_urlsuffixstring).ConfigureAwait(False)
     End Function
     Public Async Function GetCardTransactionModelListByInvoiceTransIDAsync(InvoiceTransID As Guid) As Task(Of ServerModelListReplyContext(Of CardTransactionModel))
         Dim l_urlsuffixstring = String.Format($"InvoiceTransID={{0}}", InvoiceTransID)
-        Dim l_response = Await Me.GetModelListAsync(Of CardTransactionModel)("CardTransaction/GetCardTransactionModelListByInvoiceTransID", l_urlsuffixstring).ConfigureAwait(False)
-        Return l_response
+        Return Await Me.GetModelListAsync(Of CardTransactionModel)("CardTransaction/GetCardTransactionModelListByInvoiceTransID", l_urlsuffixstring).ConfigureAwait(False)
     End Function
     Public Async Function GetCardTransactionModelListByPaymentScheduleLineAsync(PaymentScheduleLine As Guid) As Task(Of ServerModelListReplyContext(Of CardTransactionModel))
         Dim l_urlsuffixstring = String.Format($"PaymentScheduleLine={{0}}", PaymentScheduleLine)
-        Dim l_response = Await Me.GetModelListAsync(Of CardTransactionModel)("CardTransaction/GetCardTransactionModelListByPaymentScheduleLine", l_urlsuffixstring).ConfigureAwait(False)
-        Return l_response
+        Return Await Me.GetModelListAsync(Of CardTransactionModel)("CardTransaction/GetCardTransactionModelListByPaymentScheduleLine", l_urlsuffixstring).ConfigureAwait(False)
     End Function
 
     ''' <summary>

@@ -76,8 +76,7 @@ Public Class ConfigurationProxy
     End Function
     ' Get Configuration Model
     Public Async Function GetConfigurationModelAsync() As Task(Of ServerModelReplyContext(Of ConfigurationModel))
-        Dim results = Await GetModelAsync(Of ConfigurationModel)("Configuration", "").ConfigureAwait(False)
-        Return results
+        Return Await GetModelAsync(Of ConfigurationModel)("Configuration", "").ConfigureAwait(False)
     End Function
 
     ' The configuration is one record on the server, not a table of the local cache: its lookup
@@ -118,8 +117,7 @@ Public Class ConfigurationProxy
 
     Public Async Function CheckDatabaseAsync() As Task(Of ServerReplyContext)
         Dim postparams As String = ""
-        Dim result = Await PostAsync("Configuration/CheckDatabase", postparams)
-        Return result
+        Return Await PostAsync("Configuration/CheckDatabase", postparams)
     End Function
 
 #End Region

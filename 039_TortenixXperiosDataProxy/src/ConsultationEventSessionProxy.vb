@@ -120,8 +120,7 @@ Partial Public Class ConsultationEventSessionProxy
 	Public Function LookupSQL() As String
 		Dim TableName As String = "tblConsultationEventSession"
 		If Me.UseMasterDatabase Then TableName &= "Master"
-		Dim SQL As String = "Select * from " & TableName & ""
-		Return SQL
+		Return "Select * from " & TableName & ""
 	End Function
 
 #End Region

@@ -36,8 +36,7 @@ Public Class ContactActivityProxy
 
   Public Async Function SelectEmailItemsToProcessAsync(ByVal ContactActivity As Guid) As Task(Of ServerModelListReplyContext(Of ContactActivity_SelectEmailItemsToProcessModel))
     Dim qs As String = $"ContactActivity={ContactActivity}"
-    Dim rtn As ServerModelListReplyContext(Of ContactActivity_SelectEmailItemsToProcessModel) = Await GetModelListAsync(Of ContactActivity_SelectEmailItemsToProcessModel)("ContactActivity/SelectEmailItemsToProcess", qs).ConfigureAwait(False)
-    Return rtn
+    Return Await GetModelListAsync(Of ContactActivity_SelectEmailItemsToProcessModel)("ContactActivity/SelectEmailItemsToProcess", qs).ConfigureAwait(False)
   End Function
 
   ''' <summary>
@@ -46,8 +45,7 @@ Public Class ContactActivityProxy
   ''' </summary>
   Public Async Function GetContactActivityModelListAsync(Optional ByVal IncludeArchive As Boolean = False, Optional ByVal Offset As Integer = 0, Optional ByVal Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of ContactActivityModel))
     Dim qs As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-    Dim rtn As ServerModelListReplyContext(Of ContactActivityModel) = Await GetModelListAsync(Of ContactActivityModel)("ContactActivity/GetContactActivityModelList", qs).ConfigureAwait(False)
-    Return rtn
+    Return Await GetModelListAsync(Of ContactActivityModel)("ContactActivity/GetContactActivityModelList", qs).ConfigureAwait(False)
   End Function
 
   ''' <summary>
@@ -55,26 +53,22 @@ Public Class ContactActivityProxy
   ''' </summary>
   Public Async Function GetContactActivityModelAsync(ByVal ContactActivity As Guid, ByVal ContactActivityDependantsMask As Integer) As Task(Of ServerModelReplyContext(Of ContactActivityModel))
     Dim qs As String = $"ContactActivity={ContactActivity}&ContactActivityDependantsMask={ContactActivityDependantsMask}"
-    Dim rtn As ServerModelReplyContext(Of ContactActivityModel) = Await GetModelAsync(Of ContactActivityModel)("ContactActivity", qs).ConfigureAwait(False)
-    Return rtn
+    Return Await GetModelAsync(Of ContactActivityModel)("ContactActivity", qs).ConfigureAwait(False)
   End Function
 
   Public Async Function GetContactActivityModelListByCampaignStageAsync(ByVal CampaignStage As Guid, ByVal ContactActivityDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ContactActivityModel))
     Dim qs As String = $"CampaignStage={CampaignStage}&ContactActivityDependantsMask={ContactActivityDependantsMask}"
-    Dim rtn As ServerModelListReplyContext(Of ContactActivityModel) = Await GetModelListAsync(Of ContactActivityModel)("ContactActivity/GetContactActivityModelListByCampaignStage", qs).ConfigureAwait(False)
-    Return rtn
+    Return Await GetModelListAsync(Of ContactActivityModel)("ContactActivity/GetContactActivityModelListByCampaignStage", qs).ConfigureAwait(False)
   End Function
 
   Public Async Function GetContactActivityModelListByUserIDAsync(ByVal UserID As Guid, ByVal ContactActivityDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ContactActivityModel))
     Dim qs As String = $"UserID={UserID}&ContactActivityDependantsMask={ContactActivityDependantsMask}"
-    Dim rtn As ServerModelListReplyContext(Of ContactActivityModel) = Await GetModelListAsync(Of ContactActivityModel)("ContactActivity/GetContactActivityModelListByUserID", qs).ConfigureAwait(False)
-    Return rtn
+    Return Await GetModelListAsync(Of ContactActivityModel)("ContactActivity/GetContactActivityModelListByUserID", qs).ConfigureAwait(False)
   End Function
 
   Public Async Function GetContactActivityModelListByProviderMessageIDAsync(ByVal ProviderMessageID As String, ByVal ContactActivityDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ContactActivityModel))
     Dim qs As String = $"ProviderMessageID={Uri.EscapeDataString(If(ProviderMessageID, ""))}&ContactActivityDependantsMask={ContactActivityDependantsMask}"
-    Dim rtn As ServerModelListReplyContext(Of ContactActivityModel) = Await GetModelListAsync(Of ContactActivityModel)("ContactActivity/GetContactActivityModelListByProviderMessageID", qs).ConfigureAwait(False)
-    Return rtn
+    Return Await GetModelListAsync(Of ContactActivityModel)("ContactActivity/GetContactActivityModelListByProviderMessageID", qs).ConfigureAwait(False)
   End Function
 
   Public Async Function UpdateContactActivityModelAsync(ByVal ContactActivityModel As ContactActivityModel) As Task(Of ServerReplyContext)
@@ -109,15 +103,13 @@ Public Class ContactActivityProxy
     ' so renaming a ContactActivityTypeEnum member changes the type string the server receives.
     ' The data is hand-built JSON holding only the activity id.
     Dim ce As New CloudEvent($"{GetAPIKey()}", $"ContactActivity.{ContactActivityType}", $"{{""id"": ""{ContactActivity}""}}")
-    Dim rtn As ServerReplyContext = Await PostObjectAsync("ContactActivity/ProcessContactActivity", "", ce)
-    Return rtn
+    Return Await PostObjectAsync("ContactActivity/ProcessContactActivity", "", ce)
   End Function
 
   Public Async Function ProcessContactActivityItemAsync(ByVal ContactActivityType As ContactActivityModel.ContactActivityTypeEnum, ByVal ContactActivityItem As Guid) As Task(Of ServerReplyContext)
     ' The activity type is written as the enum member's name, not its numeric value.
     Dim qs As String = $"ContactActivityType={ContactActivityType}&ContactActivityItem={ContactActivityItem}"
-    Dim rc As ServerReplyContext = Await ExecuteAsync("ContactActivity/ProcessContactActivityItem", qs)
-    Return rc
+    Return Await ExecuteAsync("ContactActivity/ProcessContactActivityItem", qs)
   End Function
 
   ''' <summary>
@@ -305,8 +297,7 @@ Public Class ContactActivityProxy
 
   Public Async Function SelectSMSToSendAsync(ByVal ContactActivity As Guid) As Task(Of ServerModelListReplyContext(Of ContactActivity_SelectSMSToSendModel))
     Dim qs As String = $"ContactActivity={ContactActivity}"
-    Dim rtn As ServerModelListReplyContext(Of ContactActivity_SelectSMSToSendModel) = Await GetModelListAsync(Of ContactActivity_SelectSMSToSendModel)("ContactActivity/SelectSMSToSend", qs).ConfigureAwait(False)
-    Return rtn
+    Return Await GetModelListAsync(Of ContactActivity_SelectSMSToSendModel)("ContactActivity/SelectSMSToSend", qs).ConfigureAwait(False)
   End Function
 
   Public Async Function SelectUnsentItemsSinceDateAsync(ByVal FromDate As Date) As Task(Of ServerModelListReplyContext(Of ContactActivity_SelectUnsentItemsSinceDateModel))
@@ -314,22 +305,19 @@ Public Class ContactActivityProxy
     ' treated as local time. The quoted separators keep the shape "yyyy-MM-ddTHH:mm:ss.fffZ"
     ' whatever the current culture's date and time separators are.
     Dim qs As String = $"FromDate={FromDate.ToUniversalTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}"
-    Dim rtn As ServerModelListReplyContext(Of ContactActivity_SelectUnsentItemsSinceDateModel) = Await GetModelListAsync(Of ContactActivity_SelectUnsentItemsSinceDateModel)("ContactActivity/SelectUnsentItemsSinceDate", qs).ConfigureAwait(False)
-    Return rtn
+    Return Await GetModelListAsync(Of ContactActivity_SelectUnsentItemsSinceDateModel)("ContactActivity/SelectUnsentItemsSinceDate", qs).ConfigureAwait(False)
   End Function
 
   Public Async Function SMSActivityAsync() As Task(Of ServerModelListReplyContext(Of ContactActivity_SMSActivityModel))
     Dim qs As String = $""
-    Dim rtn As ServerModelListReplyContext(Of ContactActivity_SMSActivityModel) = Await GetModelListAsync(Of ContactActivity_SMSActivityModel)("ContactActivity/SMSActivity", qs).ConfigureAwait(False)
-    Return rtn
+    Return Await GetModelListAsync(Of ContactActivity_SMSActivityModel)("ContactActivity/SMSActivity", qs).ConfigureAwait(False)
   End Function
 
   Public Async Function SMSLogAsync(ByVal FromDate As Date, ByVal ToDate As Date) As Task(Of ServerModelListReplyContext(Of ContactActivity_SMSLogModel))
     ' Both bounds go through the same UTC conversion and fixed format as the unsent-items query,
     ' so they compare on the same basis.
     Dim qs As String = $"FromDate={FromDate.ToUniversalTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}&ToDate={ToDate.ToUniversalTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'")}"
-    Dim rtn As ServerModelListReplyContext(Of ContactActivity_SMSLogModel) = Await GetModelListAsync(Of ContactActivity_SMSLogModel)("ContactActivity/SMSLog", qs).ConfigureAwait(False)
-    Return rtn
+    Return Await GetModelListAsync(Of ContactActivity_SMSLogModel)("ContactActivity/SMSLog", qs).ConfigureAwait(False)
   End Function
 
 End Class

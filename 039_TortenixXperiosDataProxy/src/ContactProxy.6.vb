@@ -8,8 +8,7 @@ Partial Public Class ContactProxy
     Public Async Function GetContactModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmailAsync(Individual As Boolean, ContactName As String, FirstName As String, LastName As String, Email As String, FinanceEmail As String) As Task(Of ServerModelListReplyContext(Of ContactModel))
         ' The Boolean is formatted as "True" or "False".
         Dim Arguments As String = String.Format("Individual={0}&ContactName={1}&FirstName={2}&LastName={3}&Email={4}&FinanceEmail={5}", Individual, System.Uri.EscapeDataString(If(ContactName, String.Empty)), System.Uri.EscapeDataString(If(FirstName, String.Empty)), System.Uri.EscapeDataString(If(LastName, String.Empty)), System.Uri.EscapeDataString(If(Email, String.Empty)), System.Uri.EscapeDataString(If(FinanceEmail, String.Empty)))
-        Dim Reply As ServerModelListReplyContext(Of ContactModel) = Await Me.GetModelListAsync(Of ContactModel)("Contact/GetContactModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmail", Arguments).ConfigureAwait(False)
-        Return Reply
+        Return Await Me.GetModelListAsync(Of ContactModel)("Contact/GetContactModelListByIndividualContactNameFirstNameLastNameEmailFinanceEmail", Arguments).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateContactModelAsync(ContactModel As ContactModel) As Task(Of ServerReplyContext)
@@ -45,20 +44,17 @@ Partial Public Class ContactProxy
     End Function
 
     Public Async Function GetContactToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of ContactModel))
-        Dim Reply As ServerLKModelListReplyContext(Of ContactModel) = Await Me.GetToSyncAsync(Of ContactModel)("Contact", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return Reply
+        Return Await Me.GetToSyncAsync(Of ContactModel)("Contact", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
     Public Async Function FindContactsToMergeAsync(PrimaryContactID As Guid) As Task(Of ServerModelListReplyContext(Of Contact_FindContactsToMergeModel))
         Dim Arguments As String = String.Format("PrimaryContactID={0}", PrimaryContactID)
-        Dim Reply As ServerModelListReplyContext(Of Contact_FindContactsToMergeModel) = Await Me.GetModelListAsync(Of Contact_FindContactsToMergeModel)("Contact/FindContactsToMerge", Arguments).ConfigureAwait(False)
-        Return Reply
+        Return Await Me.GetModelListAsync(Of Contact_FindContactsToMergeModel)("Contact/FindContactsToMerge", Arguments).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateContactToSyncAsync(RecordInSync As Boolean, ContactModel As ContactModel) As Task(Of ServerReplyContext)
         ' A single record goes through the list version as a one-item list.
-        Dim Reply As ServerReplyContext = Await Me.UpdateContactListToSyncAsync(RecordInSync, New List(Of ContactModel) From {ContactModel}).ConfigureAwait(False)
-        Return Reply
+        Return Await Me.UpdateContactListToSyncAsync(RecordInSync, New List(Of ContactModel) From {ContactModel}).ConfigureAwait(False)
     End Function
 
 End Class

@@ -113,8 +113,7 @@ Public Class CustomerAssociationProxy
     End Function
     Public Async Function SelectDetailedAssociationsAsync(ZendevioID As Guid) As Task(Of ServerModelListReplyContext(Of CustomerAssociation_SelectDetailedAssociationsModel))
         Dim UrlParams As String = $"ZendevioID={ZendevioID}"
-        Dim reply = Await GetModelListAsync(Of CustomerAssociation_SelectDetailedAssociationsModel)($"CustomerAssociation/SelectDetailedAssociations", UrlParams).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of CustomerAssociation_SelectDetailedAssociationsModel)($"CustomerAssociation/SelectDetailedAssociations", UrlParams).ConfigureAwait(False)
     End Function
 
 #End Region
@@ -160,8 +159,7 @@ Public Class CustomerAssociationProxy
     Public Async Function UpdateCustomerAssociationToSyncAsync(RecordInSync As Boolean, CustomerAssociationModel As CustomerAssociationModel) As Task(Of ServerReplyContext)
         ' A single model goes through the list version, so it gets the same transaction
         ' handling.
-        Dim reply = Await UpdateCustomerAssociationListToSyncAsync(RecordInSync, New List(Of CustomerAssociationModel) From {CustomerAssociationModel})
-        Return reply
+        Return Await UpdateCustomerAssociationListToSyncAsync(RecordInSync, New List(Of CustomerAssociationModel) From {CustomerAssociationModel})
     End Function
 
     Public Async Function UpdateCustomerAssociationListToSyncAsync(RecordInSync As Boolean, CustomerAssociationModels As List(Of CustomerAssociationModel)) As Task(Of ServerReplyContext)
@@ -431,20 +429,17 @@ Public Class CustomerAssociationProxy
 
     Public Async Function CustomerAssociationLookupByCustomerIDAsync(CustomerID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKCustomerAssociationModel))
         Dim TableName As String = If(UseMasterDatabase, "tblCustomerAssociationMaster", "tblCustomerAssociation")
-        Dim reply = Await CustomerAssociationLookupAsync($"{TableName}.CustomerID = '{CustomerID}'")
-        Return reply
+        Return Await CustomerAssociationLookupAsync($"{TableName}.CustomerID = '{CustomerID}'")
     End Function
 
     Public Async Function CustomerAssociationLookupByZendevioIDAsync(ZendevioID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKCustomerAssociationModel))
         Dim TableName As String = If(UseMasterDatabase, "tblCustomerAssociationMaster", "tblCustomerAssociation")
-        Dim reply = Await CustomerAssociationLookupAsync($"{TableName}.ZendevioID = '{ZendevioID}'")
-        Return reply
+        Return Await CustomerAssociationLookupAsync($"{TableName}.ZendevioID = '{ZendevioID}'")
     End Function
 
     Public Async Function CustomerAssociationLookupByCustomerIDZendevioIDAsync(CustomerID As Guid, ZendevioID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKCustomerAssociationModel))
         Dim TableName As String = If(UseMasterDatabase, "tblCustomerAssociationMaster", "tblCustomerAssociation")
-        Dim reply = Await CustomerAssociationLookupAsync($"{TableName}.CustomerID = '{CustomerID}' And {TableName}.ZendevioID = '{ZendevioID}'")
-        Return reply
+        Return Await CustomerAssociationLookupAsync($"{TableName}.CustomerID = '{CustomerID}' And {TableName}.ZendevioID = '{ZendevioID}'")
     End Function
 #End Region
 
@@ -452,8 +447,7 @@ Public Class CustomerAssociationProxy
 
     Public Async Function EnsureExistsAsync(ZendevioID As Guid, CustomerID As Guid) As Task(Of ServerReplyContext)
         Dim UrlParams As String = $"&ZendevioID={ZendevioID.ToString}&CustomerID={CustomerID.ToString}"
-        Dim reply = Await PostAsync("CustomerAssociation/EnsureExists", UrlParams).ConfigureAwait(False)
-        Return reply
+        Return Await PostAsync("CustomerAssociation/EnsureExists", UrlParams).ConfigureAwait(False)
     End Function
 
 #End Region
@@ -468,32 +462,27 @@ Public Class CustomerAssociationProxy
     ''' </summary>
     Public Async Function GetCustomerAssociationModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of CustomerAssociationModel))
         Dim UrlParams As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim reply = Await GetModelListAsync(Of CustomerAssociationModel)("CustomerAssociation/GetCustomerAssociationModelList", UrlParams).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of CustomerAssociationModel)("CustomerAssociation/GetCustomerAssociationModelList", UrlParams).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCustomerAssociationModelAsync(CustomerAssociation As Guid) As Task(Of ServerModelReplyContext(Of CustomerAssociationModel))
         Dim UrlParams As String = $"CustomerAssociation={CustomerAssociation}"
-        Dim reply = Await GetModelAsync(Of CustomerAssociationModel)("CustomerAssociation", UrlParams).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelAsync(Of CustomerAssociationModel)("CustomerAssociation", UrlParams).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCustomerAssociationModelListByCustomerIDAsync(CustomerID As Guid) As Task(Of ServerModelListReplyContext(Of CustomerAssociationModel))
         Dim UrlParams As String = $"CustomerID={CustomerID}"
-        Dim reply = Await GetModelListAsync(Of CustomerAssociationModel)("CustomerAssociation/GetCustomerAssociationModelListByCustomerID", UrlParams).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of CustomerAssociationModel)("CustomerAssociation/GetCustomerAssociationModelListByCustomerID", UrlParams).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCustomerAssociationModelListByZendevioIDAsync(ZendevioID As Guid) As Task(Of ServerModelListReplyContext(Of CustomerAssociationModel))
         Dim UrlParams As String = $"ZendevioID={ZendevioID}"
-        Dim reply = Await GetModelListAsync(Of CustomerAssociationModel)("CustomerAssociation/GetCustomerAssociationModelListByZendevioID", UrlParams).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of CustomerAssociationModel)("CustomerAssociation/GetCustomerAssociationModelListByZendevioID", UrlParams).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCustomerAssociationModelListByCustomerIDZendevioIDAsync(CustomerID As Guid, ZendevioID As Guid) As Task(Of ServerModelListReplyContext(Of CustomerAssociationModel))
         Dim UrlParams As String = $"CustomerID={CustomerID}&ZendevioID={ZendevioID}"
-        Dim reply = Await GetModelListAsync(Of CustomerAssociationModel)("CustomerAssociation/GetCustomerAssociationModelListByCustomerIDZendevioID", UrlParams).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of CustomerAssociationModel)("CustomerAssociation/GetCustomerAssociationModelListByCustomerIDZendevioID", UrlParams).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateCustomerAssociationModelAsync(CustomerAssociationModel As CustomerAssociationModel) As Task(Of ServerReplyContext)

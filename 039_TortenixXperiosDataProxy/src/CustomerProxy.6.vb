@@ -56,12 +56,10 @@ Partial Public Class CustomerProxy
     End Function
 
     Public Async Function GetCustomerModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of CustomerModel))
-        Dim res = Await GetModelListAsync(Of CustomerModel)("Customer/GetCustomerModelList", String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)).ConfigureAwait(False)
-        Return res
+        Return Await GetModelListAsync(Of CustomerModel)("Customer/GetCustomerModelList", String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)).ConfigureAwait(False)
     End Function
 
     Public Async Function EnsureAssociationExistAsync(ZendevioID As Guid, CustomerID As Guid) As Task(Of ServerReplyContext)
-        Dim ServerReply = Await PostAsync("Customer/EnsureAssociationExist", String.Format("&ZendevioID={0}&CustomerID={1}", ZendevioID, CustomerID)).ConfigureAwait(False)
-        Return ServerReply
+        Return Await PostAsync("Customer/EnsureAssociationExist", String.Format("&ZendevioID={0}&CustomerID={1}", ZendevioID, CustomerID)).ConfigureAwait(False)
     End Function
 End Class

@@ -14,50 +14,43 @@ Partial Public Class DLInvoiceLineProxy
     Dim whereText As String = String.Format("{0}.SubsidyTransLineID = '{1}'", tableName, SubsidyTransLineID)
     ' All column filters share this one lookup, so the reply type and its handling are the same
     ' for every criterion.
-    Dim context As ServerLKModelListReplyContext(Of LKDLInvoiceLineModel) = Await DLInvoiceLineLookupAsync(whereText)
-    Return context
+    Return Await DLInvoiceLineLookupAsync(whereText)
   End Function
 
   Public Async Function DLInvoiceLineLookupByActivityRateAsync(ActivityRate As Guid) As Task(Of ServerLKModelListReplyContext(Of LKDLInvoiceLineModel))
     Dim tableName As String = If(Me.UseMasterDatabase, "tblDLInvoiceLineMaster", "tblDLInvoiceLine")
     Dim whereText As String = String.Format("{0}.ActivityRate = '{1}'", tableName, ActivityRate)
-    Dim context As ServerLKModelListReplyContext(Of LKDLInvoiceLineModel) = Await DLInvoiceLineLookupAsync(whereText)
-    Return context
+    Return Await DLInvoiceLineLookupAsync(whereText)
   End Function
 
   Public Async Function DLInvoiceLineLookupByBursary1Async(Bursary1 As Guid) As Task(Of ServerLKModelListReplyContext(Of LKDLInvoiceLineModel))
     Dim tableName As String = If(Me.UseMasterDatabase, "tblDLInvoiceLineMaster", "tblDLInvoiceLine")
     Dim whereText As String = String.Format("{0}.Bursary1 = '{1}'", tableName, Bursary1)
-    Dim context As ServerLKModelListReplyContext(Of LKDLInvoiceLineModel) = Await DLInvoiceLineLookupAsync(whereText)
-    Return context
+    Return Await DLInvoiceLineLookupAsync(whereText)
   End Function
 
   Public Async Function DLInvoiceLineLookupByBursary2Async(Bursary2 As Guid) As Task(Of ServerLKModelListReplyContext(Of LKDLInvoiceLineModel))
     Dim tableName As String = If(Me.UseMasterDatabase, "tblDLInvoiceLineMaster", "tblDLInvoiceLine")
     Dim whereText As String = String.Format("{0}.Bursary2 = '{1}'", tableName, Bursary2)
-    Dim context As ServerLKModelListReplyContext(Of LKDLInvoiceLineModel) = Await DLInvoiceLineLookupAsync(whereText)
-    Return context
+    Return Await DLInvoiceLineLookupAsync(whereText)
   End Function
 
   Public Async Function DLInvoiceLineLookupByDiscountCodeIDAsync(DiscountCodeID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKDLInvoiceLineModel))
     Dim tableName As String = If(Me.UseMasterDatabase, "tblDLInvoiceLineMaster", "tblDLInvoiceLine")
     Dim whereText As String = String.Format("{0}.DiscountCodeID = '{1}'", tableName, DiscountCodeID)
-    Dim context As ServerLKModelListReplyContext(Of LKDLInvoiceLineModel) = Await DLInvoiceLineLookupAsync(whereText)
-    Return context
+    Return Await DLInvoiceLineLookupAsync(whereText)
   End Function
 
   Public Async Function DLInvoiceLineLookupByTransIDAsync(TransID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKDLInvoiceLineModel))
     Dim tableName As String = If(Me.UseMasterDatabase, "tblDLInvoiceLineMaster", "tblDLInvoiceLine")
     Dim whereText As String = String.Format("{0}.TransID = '{1}'", tableName, TransID)
-    Dim context As ServerLKModelListReplyContext(Of LKDLInvoiceLineModel) = Await DLInvoiceLineLookupAsync(whereText)
-    Return context
+    Return Await DLInvoiceLineLookupAsync(whereText)
   End Function
 
   Public Async Function DLInvoiceLineLookupByLedgerCodeAsync(LedgerCode As Guid) As Task(Of ServerLKModelListReplyContext(Of LKDLInvoiceLineModel))
     Dim tableName As String = If(Me.UseMasterDatabase, "tblDLInvoiceLineMaster", "tblDLInvoiceLine")
     Dim whereText As String = String.Format("{0}.LedgerCode = '{1}'", tableName, LedgerCode)
-    Dim context As ServerLKModelListReplyContext(Of LKDLInvoiceLineModel) = Await DLInvoiceLineLookupAsync(whereText)
-    Return context
+    Return Await DLInvoiceLineLookupAsync(whereText)
   End Function
 
 End Class

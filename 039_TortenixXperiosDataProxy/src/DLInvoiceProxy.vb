@@ -116,8 +116,7 @@ Partial Public Class DLInvoiceProxy
 
     Public Async Function SelectByDebtorAcademicYearAsync(ByVal Debtor As System.Guid, ByVal AcademicYear As System.Guid) As Task(Of ServerModelListReplyContext(Of DLInvoice_SelectByDebtorAcademicYearModel))
         Dim OS As String = "Debtor=" & Debtor.ToString & "&AcademicYear=" & AcademicYear.ToString
-        Dim retVal = Await Me.GetModelListAsync(Of DLInvoice_SelectByDebtorAcademicYearModel)("DLInvoice/SelectByDebtorAcademicYear", OS).ConfigureAwait(False)
-        Return retVal
+        Return Await Me.GetModelListAsync(Of DLInvoice_SelectByDebtorAcademicYearModel)("DLInvoice/SelectByDebtorAcademicYear", OS).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -126,26 +125,22 @@ Partial Public Class DLInvoiceProxy
     ''' </summary>
     Public Async Function GetDLInvoiceModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of DLInvoiceModel))
         Dim OS As String = "IncludeArchive=" & IncludeArchive.ToString & "&Offset=" & Offset.ToString & "&Take=" & Take.ToString
-        Dim retVal = Await Me.GetModelListAsync(Of DLInvoiceModel)("DLInvoice/GetDLInvoiceModelList", OS).ConfigureAwait(False)
-        Return retVal
+        Return Await Me.GetModelListAsync(Of DLInvoiceModel)("DLInvoice/GetDLInvoiceModelList", OS).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDLInvoiceModelAsync(ByVal TransID As System.Guid, ByVal DLInvoiceDependantsMask As Integer) As Task(Of ServerModelReplyContext(Of DLInvoiceModel))
         Dim OS As String = "TransID=" & TransID.ToString & "&DLInvoiceDependantsMask=" & DLInvoiceDependantsMask.ToString
-        Dim retVal = Await Me.GetModelAsync(Of DLInvoiceModel)("DLInvoice", OS).ConfigureAwait(False)
-        Return retVal
+        Return Await Me.GetModelAsync(Of DLInvoiceModel)("DLInvoice", OS).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDLInvoiceModelListByAcademicYearAsync(ByVal AcademicYear As System.Guid, ByVal DLInvoiceDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of DLInvoiceModel))
         Dim OS As String = "AcademicYear=" & AcademicYear.ToString & "&DLInvoiceDependantsMask=" & DLInvoiceDependantsMask.ToString
-        Dim retVal = Await Me.GetModelListAsync(Of DLInvoiceModel)("DLInvoice/GetDLInvoiceModelListByAcademicYear", OS).ConfigureAwait(False)
-        Return retVal
+        Return Await Me.GetModelListAsync(Of DLInvoiceModel)("DLInvoice/GetDLInvoiceModelListByAcademicYear", OS).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDLInvoiceModelListByAcademicYearTermAsync(ByVal AcademicYearTerm As System.Guid, ByVal DLInvoiceDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of DLInvoiceModel))
         Dim OS As String = "AcademicYearTerm=" & AcademicYearTerm.ToString & "&DLInvoiceDependantsMask=" & DLInvoiceDependantsMask.ToString
-        Dim retVal = Await Me.GetModelListAsync(Of DLInvoiceModel)("DLInvoice/GetDLInvoiceModelListByAcademicYearTerm", OS).ConfigureAwait(False)
-        Return retVal
+        Return Await Me.GetModelListAsync(Of DLInvoiceModel)("DLInvoice/GetDLInvoiceModelListByAcademicYearTerm", OS).ConfigureAwait(False)
     End Function
 
 End Class

@@ -487,29 +487,25 @@ Public Class DLJournalProxy
         Dim tableName As String = If(Me.UseMasterDatabase = True, "tblDLJournalMaster", "tblDLJournal")
         ' The GUID is written in its default hyphenated form to match the text stored via
         ' ToString, because the column is compared as text.
-        Dim lookupReply As ServerLKModelListReplyContext(Of LKDLJournalModel) = Await Me.DLJournalLookupAsync(String.Format("{0}.AcademicYear = '{1}'", tableName, AcademicYear))
-        Return lookupReply
+        Return Await Me.DLJournalLookupAsync(String.Format("{0}.AcademicYear = '{1}'", tableName, AcademicYear))
     End Function
 
     Public Async Function DLJournalLookupByAcademicYearTermAsync(ByVal AcademicYearTerm As Guid) As Task(Of ServerLKModelListReplyContext(Of LKDLJournalModel))
 
         Dim tableName As String = If(Me.UseMasterDatabase = True, "tblDLJournalMaster", "tblDLJournal")
-        Dim lookupReply As ServerLKModelListReplyContext(Of LKDLJournalModel) = Await Me.DLJournalLookupAsync(String.Format("{0}.AcademicYearTerm = '{1}'", tableName, AcademicYearTerm))
-        Return lookupReply
+        Return Await Me.DLJournalLookupAsync(String.Format("{0}.AcademicYearTerm = '{1}'", tableName, AcademicYearTerm))
     End Function
 
     Public Async Function DLJournalLookupByDebtorAsync(ByVal Debtor As Guid) As Task(Of ServerLKModelListReplyContext(Of LKDLJournalModel))
 
         Dim tableName As String = If(Me.UseMasterDatabase = True, "tblDLJournalMaster", "tblDLJournal")
-        Dim lookupReply As ServerLKModelListReplyContext(Of LKDLJournalModel) = Await Me.DLJournalLookupAsync(String.Format("{0}.Debtor = '{1}'", tableName, Debtor))
-        Return lookupReply
+        Return Await Me.DLJournalLookupAsync(String.Format("{0}.Debtor = '{1}'", tableName, Debtor))
     End Function
 
     Public Async Function DLJournalLookupByInvoiceTransIDAsync(ByVal InvoiceTransID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKDLJournalModel))
 
         Dim tableName As String = If(Me.UseMasterDatabase = True, "tblDLJournalMaster", "tblDLJournal")
-        Dim lookupReply As ServerLKModelListReplyContext(Of LKDLJournalModel) = Await Me.DLJournalLookupAsync(String.Format("{0}.InvoiceTransID = '{1}'", tableName, InvoiceTransID))
-        Return lookupReply
+        Return Await Me.DLJournalLookupAsync(String.Format("{0}.InvoiceTransID = '{1}'", tableName, InvoiceTransID))
     End Function
 
     ''' <summary>
@@ -519,43 +515,37 @@ Public Class DLJournalProxy
     Public Async Function GetDLJournalModelListAsync(Optional ByVal IncludeArchive As Boolean = False, Optional ByVal Offset As Integer = 0, Optional ByVal Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of DLJournalModel))
 
         Dim requestQuery As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim reply As ServerModelListReplyContext(Of DLJournalModel) = Await Me.GetModelListAsync(Of DLJournalModel)("DLJournal/GetDLJournalModelList", requestQuery).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of DLJournalModel)("DLJournal/GetDLJournalModelList", requestQuery).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDLJournalModelAsync(ByVal TransID As Guid) As Task(Of ServerModelReplyContext(Of DLJournalModel))
 
         Dim requestQuery As String = String.Format("TransID={0}", TransID)
-        Dim reply As ServerModelReplyContext(Of DLJournalModel) = Await Me.GetModelAsync(Of DLJournalModel)("DLJournal", requestQuery).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelAsync(Of DLJournalModel)("DLJournal", requestQuery).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDLJournalModelListByAcademicYearAsync(ByVal AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of DLJournalModel))
 
         Dim requestQuery As String = String.Format("AcademicYear={0}", AcademicYear)
-        Dim reply As ServerModelListReplyContext(Of DLJournalModel) = Await Me.GetModelListAsync(Of DLJournalModel)("DLJournal/GetDLJournalModelListByAcademicYear", requestQuery).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of DLJournalModel)("DLJournal/GetDLJournalModelListByAcademicYear", requestQuery).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDLJournalModelListByAcademicYearTermAsync(ByVal AcademicYearTerm As Guid) As Task(Of ServerModelListReplyContext(Of DLJournalModel))
 
         Dim requestQuery As String = String.Format("AcademicYearTerm={0}", AcademicYearTerm)
-        Dim reply As ServerModelListReplyContext(Of DLJournalModel) = Await Me.GetModelListAsync(Of DLJournalModel)("DLJournal/GetDLJournalModelListByAcademicYearTerm", requestQuery).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of DLJournalModel)("DLJournal/GetDLJournalModelListByAcademicYearTerm", requestQuery).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDLJournalModelListByDebtorAsync(ByVal Debtor As Guid) As Task(Of ServerModelListReplyContext(Of DLJournalModel))
 
         Dim requestQuery As String = String.Format("Debtor={0}", Debtor)
-        Dim reply As ServerModelListReplyContext(Of DLJournalModel) = Await Me.GetModelListAsync(Of DLJournalModel)("DLJournal/GetDLJournalModelListByDebtor", requestQuery).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of DLJournalModel)("DLJournal/GetDLJournalModelListByDebtor", requestQuery).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDLJournalModelListByInvoiceTransIDAsync(ByVal InvoiceTransID As Guid) As Task(Of ServerModelListReplyContext(Of DLJournalModel))
 
         Dim requestQuery As String = String.Format("InvoiceTransID={0}", InvoiceTransID)
-        Dim reply As ServerModelListReplyContext(Of DLJournalModel) = Await Me.GetModelListAsync(Of DLJournalModel)("DLJournal/GetDLJournalModelListByInvoiceTransID", requestQuery).ConfigureAwait(False)
-        Return reply
+        Return Await Me.GetModelListAsync(Of DLJournalModel)("DLJournal/GetDLJournalModelListByInvoiceTransID", requestQuery).ConfigureAwait(False)
     End Function
 
     ''' <summary>

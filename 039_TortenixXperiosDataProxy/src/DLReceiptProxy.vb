@@ -259,8 +259,7 @@ Partial Public Class DLReceiptProxy
     ''' </summary>
     Public Async Function GetDLReceiptToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of DLReceiptModel))
 
-        Dim Result = Await GetToSyncAsync(Of DLReceiptModel)("DLReceipt", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return Result
+        Return Await GetToSyncAsync(Of DLReceiptModel)("DLReceipt", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
 
     End Function
     ''' <summary>

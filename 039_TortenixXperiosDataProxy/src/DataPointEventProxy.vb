@@ -496,15 +496,13 @@ Public Class DataPointEventProxy
 
     Public Async Function DataPointEventLookupByContactIDAsync(ByVal ContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKDataPointEventModel))
         Dim TableName As String = If(UseMasterDatabase, "tblDataPointEventMaster", "tblDataPointEvent")
-        Dim ModelListReply As ServerLKModelListReplyContext(Of LKDataPointEventModel) = Await DataPointEventLookupAsync(String.Format("{0}.ContactID = '{1}'", TableName, ContactID))
-        Return ModelListReply
+        Return Await DataPointEventLookupAsync(String.Format("{0}.ContactID = '{1}'", TableName, ContactID))
 
     End Function
 
     Public Async Function DataPointEventLookupByDataPointAsync(ByVal DataPoint As Guid) As Task(Of ServerLKModelListReplyContext(Of LKDataPointEventModel))
         Dim TableName As String = If(UseMasterDatabase, "tblDataPointEventMaster", "tblDataPointEvent")
-        Dim ModelListReply As ServerLKModelListReplyContext(Of LKDataPointEventModel) = Await DataPointEventLookupAsync(String.Format("{0}.DataPoint = '{1}'", TableName, DataPoint))
-        Return ModelListReply
+        Return Await DataPointEventLookupAsync(String.Format("{0}.DataPoint = '{1}'", TableName, DataPoint))
 
     End Function
 
@@ -522,27 +520,23 @@ Public Class DataPointEventProxy
         Dim Args As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
         ' ConfigureAwait(False) means code after the await may run off the caller's
         ' synchronization context.
-        Dim ModelListReply As ServerModelListReplyContext(Of DataPointEventModel) = Await GetModelListAsync(Of DataPointEventModel)("DataPointEvent/GetDataPointEventModelList", Args).ConfigureAwait(False)
-        Return ModelListReply
+        Return Await GetModelListAsync(Of DataPointEventModel)("DataPointEvent/GetDataPointEventModelList", Args).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDataPointEventModelAsync(ByVal DataPointEvent As Guid) As Task(Of ServerModelReplyContext(Of DataPointEventModel))
         Dim args As String = $"DataPointEvent={DataPointEvent.ToString}"
-        Dim ModelReply As ServerModelReplyContext(Of DataPointEventModel) = Await GetModelAsync(Of DataPointEventModel)("DataPointEvent", args).ConfigureAwait(False)
-        Return ModelReply
+        Return Await GetModelAsync(Of DataPointEventModel)("DataPointEvent", args).ConfigureAwait(False)
     End Function
 
 
     Public Async Function GetDataPointEventModelListByContactIDAsync(ByVal ContactID As Guid) As Task(Of ServerModelListReplyContext(Of DataPointEventModel))
         Dim Args As String = $"ContactID={ContactID.ToString}"
-        Dim ModelListReply As ServerModelListReplyContext(Of DataPointEventModel) = Await GetModelListAsync(Of DataPointEventModel)("DataPointEvent/GetDataPointEventModelListByContactID", Args).ConfigureAwait(False)
-        Return ModelListReply
+        Return Await GetModelListAsync(Of DataPointEventModel)("DataPointEvent/GetDataPointEventModelListByContactID", Args).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDataPointEventModelListByDataPointAsync(ByVal DataPoint As Guid) As Task(Of ServerModelListReplyContext(Of DataPointEventModel))
         Dim Args As String = $"DataPoint={DataPoint.ToString}"
-        Dim ModelListReply As ServerModelListReplyContext(Of DataPointEventModel) = Await GetModelListAsync(Of DataPointEventModel)("DataPointEvent/GetDataPointEventModelListByDataPoint", Args).ConfigureAwait(False)
-        Return ModelListReply
+        Return Await GetModelListAsync(Of DataPointEventModel)("DataPointEvent/GetDataPointEventModelListByDataPoint", Args).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateDataPointEventModelAsync(ByVal DataPointEventModel As DataPointEventModel) As Task(Of ServerReplyContext)
@@ -583,8 +577,7 @@ Public Class DataPointEventProxy
     ''' call.
     ''' </summary>
     Public Async Function GetDataPointEventToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of DataPointEventModel))
-        Dim ModelReply As ServerLKModelListReplyContext(Of DataPointEventModel) = Await GetToSyncAsync(Of DataPointEventModel)("DataPointEvent", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return ModelReply
+        Return Await GetToSyncAsync(Of DataPointEventModel)("DataPointEvent", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 #End Region
 

@@ -407,20 +407,17 @@ Public Class DataPointProxy
     ''' </summary>
     Public Async Function GetDataPointModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of DataPointModel))
         Dim sURLParameters As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim SRL As ServerModelListReplyContext(Of DataPointModel) = Await GetModelListAsync(Of DataPointModel)("DataPoint/GetDataPointModelList", sURLParameters).ConfigureAwait(False)
-        Return SRL
+        Return Await GetModelListAsync(Of DataPointModel)("DataPoint/GetDataPointModelList", sURLParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDataPointModelAsync(DataPoint As Guid, DataPointDependantsMask As Integer) As Task(Of ServerModelReplyContext(Of DataPointModel))
         Dim sURLParameters As String = $"DataPoint={DataPoint}&DataPointDependantsMask={DataPointDependantsMask}"
-        Dim SRL As ServerModelReplyContext(Of DataPointModel) = Await GetModelAsync(Of DataPointModel)("DataPoint", sURLParameters).ConfigureAwait(False)
-        Return SRL
+        Return Await GetModelAsync(Of DataPointModel)("DataPoint", sURLParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDataPointModelListByCampaignAsync(Campaign As Guid, DataPointDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of DataPointModel))
         Dim sURLParameters As String = $"Campaign={Campaign}&DataPointDependantsMask={DataPointDependantsMask}"
-        Dim SRL As ServerModelListReplyContext(Of DataPointModel) = Await GetModelListAsync(Of DataPointModel)("DataPoint/GetDataPointModelListByCampaign", sURLParameters).ConfigureAwait(False)
-        Return SRL
+        Return Await GetModelListAsync(Of DataPointModel)("DataPoint/GetDataPointModelListByCampaign", sURLParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateDataPointModelAsync(DataPointModel As DataPointModel) As Task(Of ServerReplyContext)
@@ -456,8 +453,7 @@ Public Class DataPointProxy
     End Function
 
     Public Async Function GetDataPointToSyncAsync(LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of DataPointModel))
-        Dim SRL As ServerLKModelListReplyContext(Of DataPointModel) = Await GetToSyncAsync(Of DataPointModel)("DataPoint", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return SRL
+        Return Await GetToSyncAsync(Of DataPointModel)("DataPoint", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
 End Class

@@ -13,50 +13,42 @@ Partial Public Class DebtorProxy
       Dim Params = $"InTestMode={InTestMode}"
       ' ConfigureAwait(False) lets the continuation run without the caller's synchronization
       ' context. That is harmless here because the only remaining step is returning the reply.
-      Dim Result = Await PostAsync("Debtor/RaiseIndividualInvoices", Params).ConfigureAwait(False)
-      Return Result
+      Return Await PostAsync("Debtor/RaiseIndividualInvoices", Params).ConfigureAwait(False)
    End Function
 
    Public Async Function RaiseSchoolInvoicesAsync(InTestMode As Boolean) As Task(Of ServerReplyContext)
       Dim Params = $"InTestMode={InTestMode}"
-      Dim Result = Await PostAsync("Debtor/RaiseSchoolInvoices", Params).ConfigureAwait(False)
-      Return Result
+      Return Await PostAsync("Debtor/RaiseSchoolInvoices", Params).ConfigureAwait(False)
    End Function
 
    Public Async Function CalculateSchoolInvoicesAsync(InTestMode As Boolean) As Task(Of ServerReplyContext)
       Dim Params = $"InTestMode={InTestMode}"
-      Dim Result = Await PostAsync("Debtor/CalculateSchoolInvoices", Params).ConfigureAwait(False)
-      Return Result
+      Return Await PostAsync("Debtor/CalculateSchoolInvoices", Params).ConfigureAwait(False)
    End Function
 
    Public Async Function CreateCreditsForUnfulfilledDiaryAsync(InTestMode As Boolean) As Task(Of ServerReplyContext)
       Dim Params = $"InTestMode={InTestMode}"
-      Dim Result = Await PostAsync("Debtor/CreateCreditsForUnfulfilledDiary", Params).ConfigureAwait(False)
-      Return Result
+      Return Await PostAsync("Debtor/CreateCreditsForUnfulfilledDiary", Params).ConfigureAwait(False)
    End Function
 
    Public Async Function RunPay360ReconciliationAsync(InTestMode As Boolean) As Task(Of ServerReplyContext)
       Dim Params = $"InTestMode={InTestMode}"
-      Dim Result = Await PostAsync("Debtor/RunPay360Reconciliation", Params).ConfigureAwait(False)
-      Return Result
+      Return Await PostAsync("Debtor/RunPay360Reconciliation", Params).ConfigureAwait(False)
    End Function
 
    Public Async Function ProcessAbsenceNotificationsAsync(InTestMode As Boolean) As Task(Of ServerReplyContext)
       Dim Params = $"InTestMode={InTestMode}"
-      Dim Result = Await PostAsync("Debtor/ProcessAbsenceNotifications", Params).ConfigureAwait(False)
-      Return Result
+      Return Await PostAsync("Debtor/ProcessAbsenceNotifications", Params).ConfigureAwait(False)
    End Function
 
    Public Async Function RunUKGovPayDailyCheckAsync(InTestMode As Boolean) As Task(Of ServerReplyContext)
       Dim Params = $"InTestMode={InTestMode}"
-      Dim Result = Await PostAsync("Debtor/RunUKGovPayDailyCheck", Params).ConfigureAwait(False)
-      Return Result
+      Return Await PostAsync("Debtor/RunUKGovPayDailyCheck", Params).ConfigureAwait(False)
    End Function
 
    Public Async Function RunStripeDailyCheckAsync(InTestMode As Boolean) As Task(Of ServerReplyContext)
       Dim Params = $"InTestMode={InTestMode}"
-      Dim Result = Await PostAsync("Debtor/RunStripeDailyCheck", Params).ConfigureAwait(False)
-      Return Result
+      Return Await PostAsync("Debtor/RunStripeDailyCheck", Params).ConfigureAwait(False)
    End Function
 
 End Class

@@ -501,21 +501,18 @@ Partial Public Class DefaultImageProxy
 
         ' ConfigureAwait(False) lets the continuation run without returning to the caller's
         ' synchronisation context.
-        Dim Result As ServerModelListReplyContext(Of DefaultImageModel) = Await GetModelListAsync(Of DefaultImageModel)("DefaultImage/GetDefaultImageModelList", URLParamString).ConfigureAwait(False)
-        Return Result
+        Return Await GetModelListAsync(Of DefaultImageModel)("DefaultImage/GetDefaultImageModelList", URLParamString).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetDefaultImageModelAsync(DefaultImage As Guid) As Task(Of ServerModelReplyContext(Of DefaultImageModel))
         Dim URLParamString = $"DefaultImage={DefaultImage}"
-        Dim Result As ServerModelReplyContext(Of DefaultImageModel) = Await GetModelAsync(Of DefaultImageModel)("DefaultImage", URLParamString).ConfigureAwait(False)
-        Return Result
+        Return Await GetModelAsync(Of DefaultImageModel)("DefaultImage", URLParamString).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDefaultImageModelListByDefaultImageTypeAsync(DefaultImageType As Integer) As Task(Of ServerModelListReplyContext(Of DefaultImageModel))
         Dim URLParamString = $"DefaultImageType={DefaultImageType}"
-        Dim Result As ServerModelListReplyContext(Of DefaultImageModel) = Await GetModelListAsync(Of DefaultImageModel)("DefaultImage/GetDefaultImageModelListByDefaultImageType", URLParamString).ConfigureAwait(False)
-        Return Result
+        Return Await GetModelListAsync(Of DefaultImageModel)("DefaultImage/GetDefaultImageModelListByDefaultImageType", URLParamString).ConfigureAwait(False)
 
     End Function
 

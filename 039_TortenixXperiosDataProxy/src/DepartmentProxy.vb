@@ -465,8 +465,7 @@ Partial Public Class DepartmentProxy
 
         ' A single department goes through the list version, so it follows the same insert or
         ' update and timestamp rules.
-        Dim RC As ServerReplyContext = Await UpdateDepartmentListToSyncAsync(RecordInSync, New List(Of DepartmentModel)({DepartmentModel}))
-        Return RC
+        Return Await UpdateDepartmentListToSyncAsync(RecordInSync, New List(Of DepartmentModel)({DepartmentModel}))
 
     End Function
 

@@ -36,8 +36,7 @@ Partial Public Class DiaryProxy
     Async Function ProcessAcademicYearDetailsChangedAsync(ByVal AcademicYear As Guid) As Task(Of ServerReplyContext)
 
         Dim Parameters As String = String.Format("&AcademicYear={0}", AcademicYear.ToString)
-        Dim ServerReply As ServerReplyContext = Await Me.PostAsync("Diary/ProcessAcademicYearDetailsChanged", Parameters)
-        Return ServerReply
+        Return Await Me.PostAsync("Diary/ProcessAcademicYearDetailsChanged", Parameters)
 
     End Function
 #End Region

@@ -14,8 +14,7 @@ Partial Public Class DiaryProxy
         Dim urlParameters As String = String.Format("ActivityPlanYear={0}&ContactCategory={1}&ContactID={2}", ActivityPlanYear, ContactCategory, ContactID)
         ' ConfigureAwait(False) means the continuation does not resume on the caller's context.
         ' The reply is returned unchecked, so callers inspect it themselves.
-        Dim result As ServerModelListReplyContext(Of Diary_SelectStatsByActivityPlanYearModel) = Await GetModelListAsync(Of Diary_SelectStatsByActivityPlanYearModel)("Diary/SelectStatsByActivityPlanYear", urlParameters).ConfigureAwait(False)
-        Return result
+        Return Await GetModelListAsync(Of Diary_SelectStatsByActivityPlanYearModel)("Diary/SelectStatsByActivityPlanYear", urlParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function SelectActivityPlansInWeekByTeacherAsync(WeekStart As DateTime, TeacherID As Guid) As Task(Of ServerModelListReplyContext(Of Diary_SelectActivityPlansInWeekByTeacherModel))
@@ -24,20 +23,17 @@ Partial Public Class DiaryProxy
         ' DateTime of Unspecified kind is treated as local, so local midnight at UTC+1 is sent as
         ' 23:00 the previous day.
         Dim urlParameters As String = String.Format("WeekStart={0}&TeacherID={1}", WeekStart.ToUniversalTime().ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"), TeacherID)
-        Dim result As ServerModelListReplyContext(Of Diary_SelectActivityPlansInWeekByTeacherModel) = Await GetModelListAsync(Of Diary_SelectActivityPlansInWeekByTeacherModel)("Diary/SelectActivityPlansInWeekByTeacher", urlParameters).ConfigureAwait(False)
-        Return result
+        Return Await GetModelListAsync(Of Diary_SelectActivityPlansInWeekByTeacherModel)("Diary/SelectActivityPlansInWeekByTeacher", urlParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function SelectTaskResultBreakdownByActivityPlanYearAsync(ActivityPlanYear As Guid) As Task(Of ServerModelListReplyContext(Of Diary_SelectTaskResultBreakdownByActivityPlanYearModel))
         Dim urlParameters As String = String.Format("ActivityPlanYear={0}", ActivityPlanYear)
-        Dim result As ServerModelListReplyContext(Of Diary_SelectTaskResultBreakdownByActivityPlanYearModel) = Await GetModelListAsync(Of Diary_SelectTaskResultBreakdownByActivityPlanYearModel)("Diary/SelectTaskResultBreakdownByActivityPlanYear", urlParameters).ConfigureAwait(False)
-        Return result
+        Return Await GetModelListAsync(Of Diary_SelectTaskResultBreakdownByActivityPlanYearModel)("Diary/SelectTaskResultBreakdownByActivityPlanYear", urlParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function SelectTaskResultsByActivityPlanYearAcademicYearTermAsync(ActivityPlanYear As Guid, AcademicYearTerm As Guid, TeacherID As Guid) As Task(Of ServerModelListReplyContext(Of Diary_SelectTaskResultsByActivityPlanYearAcademicYearTermModel))
         Dim urlParameters As String = String.Format("ActivityPlanYear={0}&AcademicYearTerm={1}&TeacherID={2}", ActivityPlanYear, AcademicYearTerm, TeacherID)
-        Dim result As ServerModelListReplyContext(Of Diary_SelectTaskResultsByActivityPlanYearAcademicYearTermModel) = Await GetModelListAsync(Of Diary_SelectTaskResultsByActivityPlanYearAcademicYearTermModel)("Diary/SelectTaskResultsByActivityPlanYearAcademicYearTerm", urlParameters).ConfigureAwait(False)
-        Return result
+        Return Await GetModelListAsync(Of Diary_SelectTaskResultsByActivityPlanYearAcademicYearTermModel)("Diary/SelectTaskResultsByActivityPlanYearAcademicYearTerm", urlParameters).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -46,14 +42,12 @@ Partial Public Class DiaryProxy
     ''' </summary>
     Public Async Function SelectTeacherGroupLessonAssociationAsync(TeacherID As Guid, AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of Diary_SelectTeacherGroupLessonAssociationModel))
         Dim urlParameters As String = String.Format("TeacherID={0}&AcademicYear={1}", TeacherID, AcademicYear)
-        Dim result As ServerModelListReplyContext(Of Diary_SelectTeacherGroupLessonAssociationModel) = Await GetModelListAsync(Of Diary_SelectTeacherGroupLessonAssociationModel)("Diary/SelectTeacherGroupLessonAssociation", urlParameters).ConfigureAwait(False)
-        Return result
+        Return Await GetModelListAsync(Of Diary_SelectTeacherGroupLessonAssociationModel)("Diary/SelectTeacherGroupLessonAssociation", urlParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function SelectTeacherLessonsByAcademicYearAsync(AcademicYear As Guid, TeacherID As Guid) As Task(Of ServerModelListReplyContext(Of Diary_SelectTeacherLessonsByAcademicYearModel))
         Dim urlParameters As String = String.Format("AcademicYear={0}&TeacherID={1}", AcademicYear, TeacherID)
-        Dim result As ServerModelListReplyContext(Of Diary_SelectTeacherLessonsByAcademicYearModel) = Await GetModelListAsync(Of Diary_SelectTeacherLessonsByAcademicYearModel)("Diary/SelectTeacherLessonsByAcademicYear", urlParameters).ConfigureAwait(False)
-        Return result
+        Return Await GetModelListAsync(Of Diary_SelectTeacherLessonsByAcademicYearModel)("Diary/SelectTeacherLessonsByAcademicYear", urlParameters).ConfigureAwait(False)
     End Function
 
 #End Region

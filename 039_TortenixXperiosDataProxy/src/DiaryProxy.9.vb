@@ -11,8 +11,7 @@ Partial Public Class DiaryProxy
     ''' </summary>
     Public Async Function SelectAnnualTeacherStatsAsync(ByVal Owner As Guid, ByVal AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of Diary_SelectAnnualTeacherStatsModel))
         Dim Arguments As String = $"Owner={Owner}&AcademicYear={AcademicYear}"
-        Dim Result As ServerModelListReplyContext(Of Diary_SelectAnnualTeacherStatsModel) = Await GetModelListAsync(Of Diary_SelectAnnualTeacherStatsModel)("Diary/SelectAnnualTeacherStats", Arguments).ConfigureAwait(False)
-        Return Result
+        Return Await GetModelListAsync(Of Diary_SelectAnnualTeacherStatsModel)("Diary/SelectAnnualTeacherStats", Arguments).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -20,20 +19,17 @@ Partial Public Class DiaryProxy
     ''' </summary>
     Public Async Function SendRegisterNotificationsAsync() As Task(Of ServerModelListReplyContext(Of Diary_SendRegisterNotificationsModel))
         Dim Arguments As String = $""
-        Dim Result As ServerModelListReplyContext(Of Diary_SendRegisterNotificationsModel) = Await GetModelListAsync(Of Diary_SendRegisterNotificationsModel)("Diary/SendRegisterNotifications", Arguments).ConfigureAwait(False)
-        Return Result
+        Return Await GetModelListAsync(Of Diary_SendRegisterNotificationsModel)("Diary/SendRegisterNotifications", Arguments).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdatePupilOffsetAsync(ByVal DiaryID As Guid, ByVal PupilOffset As Integer) As Task(Of ServerModelListReplyContext(Of Diary_UpdatePupilOffsetModel))
         Dim Arguments As String = $"DiaryID={DiaryID}&PupilOffset={PupilOffset}"
-        Dim Result As ServerModelListReplyContext(Of Diary_UpdatePupilOffsetModel) = Await GetModelListAsync(Of Diary_UpdatePupilOffsetModel)("Diary/UpdatePupilOffset", Arguments).ConfigureAwait(False)
-        Return Result
+        Return Await GetModelListAsync(Of Diary_UpdatePupilOffsetModel)("Diary/UpdatePupilOffset", Arguments).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateTaskResultAsync(ByVal DiaryID As Guid, ByVal TaskResult As Guid) As Task(Of ServerModelListReplyContext(Of Diary_UpdateTaskResultModel))
         Dim Arguments As String = $"DiaryID={DiaryID}&TaskResult={TaskResult}"
-        Dim Result As ServerModelListReplyContext(Of Diary_UpdateTaskResultModel) = Await GetModelListAsync(Of Diary_UpdateTaskResultModel)("Diary/UpdateTaskResult", Arguments).ConfigureAwait(False)
-        Return Result
+        Return Await GetModelListAsync(Of Diary_UpdateTaskResultModel)("Diary/UpdateTaskResult", Arguments).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -43,21 +39,18 @@ Partial Public Class DiaryProxy
     Public Async Function GetDiaryModelListAsync(Optional ByVal IncludeArchive As Boolean = False, Optional ByVal Offset As Integer = 0, Optional ByVal Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of DiaryModel))
         ' Booleans interpolate as "True" or "False", capitalised.
         Dim Arguments As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim Result As ServerModelListReplyContext(Of DiaryModel) = Await GetModelListAsync(Of DiaryModel)("Diary/GetDiaryModelList", Arguments).ConfigureAwait(False)
-        Return Result
+        Return Await GetModelListAsync(Of DiaryModel)("Diary/GetDiaryModelList", Arguments).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDiaryModelAsync(ByVal DiaryID As Guid) As Task(Of ServerModelReplyContext(Of DiaryModel))
         Dim Arguments As String = $"DiaryID={DiaryID}"
         ' A single entry is fetched from the bare "Diary" route, not a "Diary/..." action.
-        Dim Result As ServerModelReplyContext(Of DiaryModel) = Await GetModelAsync(Of DiaryModel)("Diary", Arguments).ConfigureAwait(False)
-        Return Result
+        Return Await GetModelAsync(Of DiaryModel)("Diary", Arguments).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDiaryModelListByAcademicYearAsync(ByVal AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of DiaryModel))
         Dim Arguments As String = $"AcademicYear={AcademicYear}"
-        Dim Result As ServerModelListReplyContext(Of DiaryModel) = Await GetModelListAsync(Of DiaryModel)("Diary/GetDiaryModelListByAcademicYear", Arguments).ConfigureAwait(False)
-        Return Result
+        Return Await GetModelListAsync(Of DiaryModel)("Diary/GetDiaryModelListByAcademicYear", Arguments).ConfigureAwait(False)
     End Function
 
 End Class

@@ -533,8 +533,7 @@ Public Class ErrorLogProxy
 
         Dim _Predicate As String = $"{_TableName}.ErrorLog = '{ErrorLog}'"
 
-        Dim _rsList = Await ErrorLogLookupAsync(_Predicate)
-        Return _rsList
+        Return Await ErrorLogLookupAsync(_Predicate)
 
     End Function
 
@@ -629,8 +628,7 @@ Public Class ErrorLogProxy
 
     Public Async Function GetErrorLogToSyncAsync(ByVal LastSyncDateTime As DateTime, ByVal Offset As Integer, ByVal Take As Integer, ByVal CustomerID As Guid, ByVal Owner As Guid, ByVal SyncSplitMode As Core.DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of ErrorLogModel))
 
-        Dim _response = Await GetToSyncAsync(Of ErrorLogModel)("ErrorLog", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return _response
+        Return Await GetToSyncAsync(Of ErrorLogModel)("ErrorLog", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
 
     End Function
 

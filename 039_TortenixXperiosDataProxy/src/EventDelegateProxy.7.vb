@@ -44,8 +44,7 @@ Partial Public Class EventDelegateProxy
         Dim options As String = String.Format("EventDelegateID={0}", EventDelegateID)
         ' ConfigureAwait(False) lets the continuation resume off the caller's context, unlike the
         ' lookup methods here.
-        Dim rtn As ServerModelListReplyContext(Of EventDelegate_SelectForOfferModel) = Await Me.GetModelListAsync(Of EventDelegate_SelectForOfferModel)("EventDelegate/SelectForOffer", options).ConfigureAwait(False)
-        Return rtn
+        Return Await Me.GetModelListAsync(Of EventDelegate_SelectForOfferModel)("EventDelegate/SelectForOffer", options).ConfigureAwait(False)
     End Function
     Public Async Function EventDelegateLookupByInvoiceTransIDAsync(InvoiceTransID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKEventDelegateModel))
 

@@ -17,8 +17,7 @@ Partial Public Class EventDelegateProxy
         ' 'xxxxxxxx-xxxx-xxxx-xxxx-xxxxxxxxxxxx', so the quoted literal never contains a quote
         ' character.
         Dim WhereClause As String = $"{Table}.DepositInvoiceTransID = '{DepositInvoiceTransID.ToString}'"
-        Dim RetVal = Await EventDelegateLookupAsync(WhereClause)
-        Return RetVal
+        Return Await EventDelegateLookupAsync(WhereClause)
     End Function
 
     ''' <summary>
@@ -28,43 +27,37 @@ Partial Public Class EventDelegateProxy
     Public Async Function EventDelegateLookupByEventIDAsync(EventID as Guid) As Task(of ServerLKModelListReplyContext(of LKEventDelegateModel))
         Dim Table As String = If(Me.UseMasterDatabase, "tblEventDelegateMaster", "tblEventDelegate")
         Dim WhereClause As String = $"{Table}.EventID = '{EventID.ToString}'"
-        Dim RetVal = Await EventDelegateLookupAsync(WhereClause)
-        Return RetVal
+        Return Await EventDelegateLookupAsync(WhereClause)
     End Function
 
     Public Async Function EventDelegateLookupByInterestSourceAsync(InterestSource as Guid) As Task(of ServerLKModelListReplyContext(of LKEventDelegateModel))
         Dim Table As String = If(Me.UseMasterDatabase, "tblEventDelegateMaster", "tblEventDelegate")
         Dim WhereClause As String = $"{Table}.InterestSource = '{InterestSource.ToString}'"
-        Dim RetVal = Await EventDelegateLookupAsync(WhereClause)
-        Return RetVal
+        Return Await EventDelegateLookupAsync(WhereClause)
     End Function
 
     Public Async Function EventDelegateLookupByLeaveReasonAsync(LeaveReason as Guid) As Task(of ServerLKModelListReplyContext(of LKEventDelegateModel))
         Dim Table As String = If(Me.UseMasterDatabase, "tblEventDelegateMaster", "tblEventDelegate")
         Dim WhereClause As String = $"{Table}.LeaveReason = '{LeaveReason.ToString}'"
-        Dim RetVal = Await EventDelegateLookupAsync(WhereClause)
-        Return RetVal
+        Return Await EventDelegateLookupAsync(WhereClause)
     End Function
 
     Public Async Function EventDelegateLookupByAdditionalInformationFormAsync(AdditionalInformationForm as Guid) As Task(of ServerLKModelListReplyContext(of LKEventDelegateModel))
         Dim Table As String = If(Me.UseMasterDatabase, "tblEventDelegateMaster", "tblEventDelegate")
         Dim WhereClause As String = $"{Table}.AdditionalInformationForm = '{AdditionalInformationForm.ToString}'"
-        Dim RetVal = Await EventDelegateLookupAsync(WhereClause)
-        Return RetVal
+        Return Await EventDelegateLookupAsync(WhereClause)
     End Function
 
     Public Async Function EventDelegateLookupByPupilIDAsync(PupilID as Guid) As Task(of ServerLKModelListReplyContext(of LKEventDelegateModel))
         Dim Table As String = If(Me.UseMasterDatabase, "tblEventDelegateMaster", "tblEventDelegate")
         Dim WhereClause As String = $"{Table}.PupilID = '{PupilID.ToString}'"
-        Dim RetVal = Await EventDelegateLookupAsync(WhereClause)
-        Return RetVal
+        Return Await EventDelegateLookupAsync(WhereClause)
     End Function
 
     Public Async Function EventDelegateLookupByRemissionAsync(Remission as Guid) As Task(of ServerLKModelListReplyContext(of LKEventDelegateModel))
         Dim Table As String = If(Me.UseMasterDatabase, "tblEventDelegateMaster", "tblEventDelegate")
         Dim WhereClause As String = $"{Table}.Remission = '{Remission.ToString}'"
-        Dim RetVal = Await EventDelegateLookupAsync(WhereClause)
-        Return RetVal
+        Return Await EventDelegateLookupAsync(WhereClause)
     End Function
 
 End Class

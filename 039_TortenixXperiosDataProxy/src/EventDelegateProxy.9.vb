@@ -121,8 +121,7 @@ Partial Public Class EventDelegateProxy
         Dim args As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
         ' ConfigureAwait(False) lets the method resume off the caller's synchronization
         ' context.
-        Dim retVal = Await GetModelListAsync(Of EventDelegateModel)("EventDelegate/GetEventDelegateModelList", args).ConfigureAwait(False)
-        Return retVal
+        Return Await GetModelListAsync(Of EventDelegateModel)("EventDelegate/GetEventDelegateModelList", args).ConfigureAwait(False)
     End Function
 
 End Class

@@ -108,8 +108,7 @@ Public Class EventExtraProxy
 
     Async Function SelectAvailabilityAsync(ByVal EventExtra As Guid) As Task(Of ServerModelListReplyContext(Of Tortenix.Xperios.Models.EventExtra_SelectAvailabilityModel))
         Dim prms = String.Format("EventExtra={0}", EventExtra)
-        Dim rc = Await GetModelListAsync(Of Tortenix.Xperios.Models.EventExtra_SelectAvailabilityModel)("EventExtra/SelectAvailability", prms).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of Tortenix.Xperios.Models.EventExtra_SelectAvailabilityModel)("EventExtra/SelectAvailability", prms).ConfigureAwait(False)
     End Function
 
     Async Function UpdateEventExtraModelListAsync(ByVal EventExtraModels As List(Of EventExtraModel)) As Task(Of ServerReplyContext)
@@ -435,8 +434,7 @@ Public Class EventExtraProxy
         End If
         ' Rows come back filtered and sorted by the same rules as EventExtraLookupAsync, including
         ' the RecordDeleted filter.
-        Dim lksReply = Await EventExtraLookupAsync(String.Format("{0}.EventID = '{1}'", ViewName, EventID))
-        Return lksReply
+        Return Await EventExtraLookupAsync(String.Format("{0}.EventID = '{1}'", ViewName, EventID))
     End Function
 
     Async Function EventExtraLookupByLedgerCodeAsync(ByVal LedgerCode As Guid) As Task(Of ServerLKModelListReplyContext(Of LKEventExtraModel))
@@ -446,8 +444,7 @@ Public Class EventExtraProxy
         Else
             ViewName = "tblEventExtra"
         End If
-        Dim lksReply = Await EventExtraLookupAsync(String.Format("{0}.LedgerCode = '{1}'", ViewName, LedgerCode))
-        Return lksReply
+        Return Await EventExtraLookupAsync(String.Format("{0}.LedgerCode = '{1}'", ViewName, LedgerCode))
     End Function
 
     Async Function EventExtraLookupByVATCodeAsync(ByVal VATCode As Guid) As Task(Of ServerLKModelListReplyContext(Of LKEventExtraModel))
@@ -457,8 +454,7 @@ Public Class EventExtraProxy
         Else
             ViewName = "tblEventExtra"
         End If
-        Dim lksReply = Await EventExtraLookupAsync(String.Format("{0}.VATCode = '{1}'", ViewName, VATCode))
-        Return lksReply
+        Return Await EventExtraLookupAsync(String.Format("{0}.VATCode = '{1}'", ViewName, VATCode))
     End Function
 
     ' Client side proxy Partial - None of these routines run on the server
@@ -472,15 +468,13 @@ Public Class EventExtraProxy
         ' The defaults produce IncludeArchive=False&Offset=0&Take=10000. The next page of 10000
         ' would use Offset=10000.
         Dim prms = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim rc = Await GetModelListAsync(Of EventExtraModel)("EventExtra/GetEventExtraModelList", prms).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of EventExtraModel)("EventExtra/GetEventExtraModelList", prms).ConfigureAwait(False)
     End Function
 
     ' GetEventExtraModel - Return single record by Unique Key
     Async Function GetEventExtraModelAsync(ByVal EventExtra As Guid) As Task(Of ServerModelReplyContext(Of EventExtraModel))
         Dim prms = String.Format("EventExtra={0}", EventExtra)
-        Dim rc = Await GetModelAsync(Of EventExtraModel)("EventExtra", prms).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelAsync(Of EventExtraModel)("EventExtra", prms).ConfigureAwait(False)
     End Function
 
     ' Views by Foreign Keys
@@ -488,22 +482,19 @@ Public Class EventExtraProxy
     ' GetEventExtraModelListByEventID - Return list filtered by EventID
     Async Function GetEventExtraModelListByEventIDAsync(ByVal EventID As Guid) As Task(Of ServerModelListReplyContext(Of EventExtraModel))
         Dim prms = String.Format("EventID={0}", EventID)
-        Dim rc = Await GetModelListAsync(Of EventExtraModel)("EventExtra/GetEventExtraModelListByEventID", prms).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of EventExtraModel)("EventExtra/GetEventExtraModelListByEventID", prms).ConfigureAwait(False)
     End Function
 
     ' GetEventExtraModelListByLedgerCode - Return list filtered by LedgerCode
     Async Function GetEventExtraModelListByLedgerCodeAsync(ByVal LedgerCode As Guid) As Task(Of ServerModelListReplyContext(Of EventExtraModel))
         Dim prms = String.Format("LedgerCode={0}", LedgerCode)
-        Dim rc = Await GetModelListAsync(Of EventExtraModel)("EventExtra/GetEventExtraModelListByLedgerCode", prms).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of EventExtraModel)("EventExtra/GetEventExtraModelListByLedgerCode", prms).ConfigureAwait(False)
     End Function
 
     ' GetEventExtraModelListByVATCode - Return list filtered by VATCode
     Async Function GetEventExtraModelListByVATCodeAsync(ByVal VATCode As Guid) As Task(Of ServerModelListReplyContext(Of EventExtraModel))
         Dim prms = String.Format("VATCode={0}", VATCode)
-        Dim rc = Await GetModelListAsync(Of EventExtraModel)("EventExtra/GetEventExtraModelListByVATCode", prms).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of EventExtraModel)("EventExtra/GetEventExtraModelListByVATCode", prms).ConfigureAwait(False)
     End Function
 
     ' UpdateEventExtraModelAsync -  update a single record

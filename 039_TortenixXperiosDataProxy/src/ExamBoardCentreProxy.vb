@@ -115,8 +115,7 @@ Public Class ExamBoardCentreProxy
         If UseMasterDatabase Then
             TableName &= "Master"
         End If
-        Dim sSQL As String = "Select * from " & TableName & ""
-        Return sSQL
+        Return "Select * from " & TableName & ""
     End Function
 #End Region
 #Region "Sync Functions"
@@ -415,8 +414,7 @@ Public Class ExamBoardCentreProxy
     End Function
     Public Async Function ExamBoardCentreLookupByExamBoardAsync(ExamBoard As Guid) As Task(Of ServerLKModelListReplyContext(Of LKExamBoardCentreModel))
         Dim TableName As String = If(UseMasterDatabase, "tblExamBoardCentreMaster", "tblExamBoardCentre")
-        Dim lReply = Await ExamBoardCentreLookupAsync($"{TableName}.ExamBoard = '{ExamBoard}'")
-        Return lReply
+        Return Await ExamBoardCentreLookupAsync($"{TableName}.ExamBoard = '{ExamBoard}'")
     End Function
 #End Region
 #Region "Async Function"
@@ -427,24 +425,21 @@ Public Class ExamBoardCentreProxy
     ''' </summary>
     Public Async Function GetExamBoardCentreModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of ExamBoardCentreModel))
         Dim sCriteria As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim lret = Await GetModelListAsync(Of ExamBoardCentreModel)("ExamBoardCentre/GetExamBoardCentreModelList", sCriteria).ConfigureAwait(False)
-        Return lret
+        Return Await GetModelListAsync(Of ExamBoardCentreModel)("ExamBoardCentre/GetExamBoardCentreModelList", sCriteria).ConfigureAwait(False)
     End Function
 #End Region
 
 #Region "GET"
     Public Async Function GetExamBoardCentreModelAsync(ExamBoardCentre As Guid) As Task(Of ServerModelReplyContext(Of ExamBoardCentreModel))
         Dim sCriteria As String = String.Format("ExamBoardCentre={0}", ExamBoardCentre)
-        Dim lret = Await GetModelAsync(Of ExamBoardCentreModel)("ExamBoardCentre", sCriteria).ConfigureAwait(False)
-        Return lret
+        Return Await GetModelAsync(Of ExamBoardCentreModel)("ExamBoardCentre", sCriteria).ConfigureAwait(False)
     End Function
 #End Region
 
 #Region "GET LIST BY"
     Public Async Function GetExamBoardCentreModelListByExamBoardAsync(ExamBoard As Guid) As Task(Of ServerModelListReplyContext(Of ExamBoardCentreModel))
         Dim sCriteria As String = String.Format("ExamBoard={0}", ExamBoard)
-        Dim lret = Await GetModelListAsync(Of ExamBoardCentreModel)("ExamBoardCentre/GetExamBoardCentreModelListByExamBoard", sCriteria).ConfigureAwait(False)
-        Return lret
+        Return Await GetModelListAsync(Of ExamBoardCentreModel)("ExamBoardCentre/GetExamBoardCentreModelListByExamBoard", sCriteria).ConfigureAwait(False)
     End Function
 #End Region
 
@@ -489,8 +484,7 @@ Public Class ExamBoardCentreProxy
 
 #Region "Async Functions For Offline App Sync"
     Public Async Function GetExamBoardCentreToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of ExamBoardCentreModel))
-        Dim lRet = Await GetToSyncAsync(Of ExamBoardCentreModel)("ExamBoardCentre", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return lRet
+        Return Await GetToSyncAsync(Of ExamBoardCentreModel)("ExamBoardCentre", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 #End Region
 End Class

@@ -567,62 +567,52 @@ Public Class ExamRecordProxy
         Dim TempTable As String = If(Me.UseMasterDatabase, "tblExamRecordMaster", "tblExamRecord")
         ' Rows whose Activity column is NULL never satisfy an equality test, so records without
         ' this link are never returned. The same holds for every ExamRecordLookupBy method.
-        Dim result = Await ExamRecordLookupAsync(String.Format("{0}.Activity = '{1}'", TempTable, Activity))
-        Return result
+        Return Await ExamRecordLookupAsync(String.Format("{0}.Activity = '{1}'", TempTable, Activity))
     End Function
 
     Public Async Function ExamRecordLookupByExamBoardAsync(ExamBoard As Guid) As Task(Of ServerLKModelListReplyContext(Of LKExamRecordModel))
         Dim TempTable As String = If(Me.UseMasterDatabase, "tblExamRecordMaster", "tblExamRecord")
-        Dim result = Await ExamRecordLookupAsync(String.Format("{0}.ExamBoard = '{1}'", TempTable, ExamBoard))
-        Return result
+        Return Await ExamRecordLookupAsync(String.Format("{0}.ExamBoard = '{1}'", TempTable, ExamBoard))
     End Function
 
     Public Async Function ExamRecordLookupByExamBoardGradeAsync(ExamBoardGrade As Guid) As Task(Of ServerLKModelListReplyContext(Of LKExamRecordModel))
         Dim TempTable As String = If(Me.UseMasterDatabase, "tblExamRecordMaster", "tblExamRecord")
-        Dim result = Await ExamRecordLookupAsync(String.Format("{0}.ExamBoardGrade = '{1}'", TempTable, ExamBoardGrade))
-        Return result
+        Return Await ExamRecordLookupAsync(String.Format("{0}.ExamBoardGrade = '{1}'", TempTable, ExamBoardGrade))
     End Function
 
     Public Async Function ExamRecordLookupByExamSessionApplicantAsync(ExamSessionApplicant As Guid) As Task(Of ServerLKModelListReplyContext(Of LKExamRecordModel))
         Dim TempTable As String = If(Me.UseMasterDatabase, "tblExamRecordMaster", "tblExamRecord")
-        Dim result = Await ExamRecordLookupAsync(String.Format("{0}.ExamSessionApplicant = '{1}'", TempTable, ExamSessionApplicant))
-        Return result
+        Return Await ExamRecordLookupAsync(String.Format("{0}.ExamSessionApplicant = '{1}'", TempTable, ExamSessionApplicant))
     End Function
 
     Public Async Function ExamRecordLookupByExamBoardSubjectAsync(ExamBoardSubject As Guid) As Task(Of ServerLKModelListReplyContext(Of LKExamRecordModel))
         Dim TempTable As String = If(Me.UseMasterDatabase, "tblExamRecordMaster", "tblExamRecord")
-        Dim result = Await ExamRecordLookupAsync(String.Format("{0}.ExamBoardSubject = '{1}'", TempTable, ExamBoardSubject))
-        Return result
+        Return Await ExamRecordLookupAsync(String.Format("{0}.ExamBoardSubject = '{1}'", TempTable, ExamBoardSubject))
     End Function
 
     Public Async Function ExamRecordLookupByGroupMemberIDAsync(GroupMemberID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKExamRecordModel))
         Dim TempTable As String = If(Me.UseMasterDatabase, "tblExamRecordMaster", "tblExamRecord")
-        Dim result = Await ExamRecordLookupAsync(String.Format("{0}.GroupMemberID = '{1}'", TempTable, GroupMemberID))
-        Return result
+        Return Await ExamRecordLookupAsync(String.Format("{0}.GroupMemberID = '{1}'", TempTable, GroupMemberID))
     End Function
 
     Public Async Function ExamRecordLookupByPupilIDAsync(PupilID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKExamRecordModel))
         Dim TempTable As String = If(Me.UseMasterDatabase, "tblExamRecordMaster", "tblExamRecord")
-        Dim result = Await ExamRecordLookupAsync(String.Format("{0}.PupilID = '{1}'", TempTable, PupilID))
-        Return result
+        Return Await ExamRecordLookupAsync(String.Format("{0}.PupilID = '{1}'", TempTable, PupilID))
     End Function
 
     Public Async Function ExamRecordLookupBySubjectAsync(Subject As Guid) As Task(Of ServerLKModelListReplyContext(Of LKExamRecordModel))
         Dim TempTable As String = If(Me.UseMasterDatabase, "tblExamRecordMaster", "tblExamRecord")
-        Dim result = Await ExamRecordLookupAsync(String.Format("{0}.Subject = '{1}'", TempTable, Subject))
-        Return result
+        Return Await ExamRecordLookupAsync(String.Format("{0}.Subject = '{1}'", TempTable, Subject))
     End Function
 
     Public Async Function ExamRecordLookupByTeacherIDAsync(TeacherID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKExamRecordModel))
         Dim TempTable As String = If(Me.UseMasterDatabase, "tblExamRecordMaster", "tblExamRecord")
-        Dim result = Await ExamRecordLookupAsync(String.Format("{0}.TeacherID = '{1}'", TempTable, TeacherID))
-        Return result
+        Return Await ExamRecordLookupAsync(String.Format("{0}.TeacherID = '{1}'", TempTable, TeacherID))
     End Function
 
     Public Async Function ExamRecordLookupByTuitionApplicantAsync(TuitionApplicant As Guid) As Task(Of ServerLKModelListReplyContext(Of LKExamRecordModel))
         Dim TempTable As String = If(Me.UseMasterDatabase, "tblExamRecordMaster", "tblExamRecord")
-        Dim result = Await ExamRecordLookupAsync(String.Format("{0}.TuitionApplicant = '{1}'", TempTable, TuitionApplicant))
-        Return result
+        Return Await ExamRecordLookupAsync(String.Format("{0}.TuitionApplicant = '{1}'", TempTable, TuitionApplicant))
     End Function
 
     Public Async Function GetExamRecordModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of ExamRecordModel))

@@ -143,8 +143,7 @@ Public Class ExamSessionProxy
         If Me.UseMasterDatabase Then
             obj = obj & "Master"
         End If
-        Dim sql As String = "Select * from " & obj & ""
-        Return sql
+        Return "Select * from " & obj & ""
     End Function
     Public Async Function SelectOnLineAvailabilityAsync(ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of ExamSession_SelectOnLineAvailabilityModel))
         Dim reply As ServerModelListReplyContext(Of ExamSession_SelectOnLineAvailabilityModel)
@@ -155,33 +154,27 @@ Public Class ExamSessionProxy
 
     Public Async Function GetExamSessionModelListByExamSessionAsync(ExamSession As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
         Dim Parameters As String = String.Format("ExamSession={0}&ExamSessionDependantsMask={1}", ExamSession, ExamSessionDependantsMask)
-        Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByExamSession", Parameters).ConfigureAwait(False)
-        Return ret
+        Return Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByExamSession", Parameters).ConfigureAwait(False)
     End Function
     Public Async Function GetExamSessionModelListByLedgerCodeAsync(LedgerCode As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
         Dim Parameters As String = String.Format("LedgerCode={0}&ExamSessionDependantsMask={1}", LedgerCode, ExamSessionDependantsMask)
-        Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByLedgerCode", Parameters).ConfigureAwait(False)
-        Return ret
+        Return Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByLedgerCode", Parameters).ConfigureAwait(False)
     End Function
     Public Async Function GetExamSessionModelListByAdditionalInformationFormAsync(AdditionalInformationForm As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
         Dim Parameters As String = String.Format("AdditionalInformationForm={0}&ExamSessionDependantsMask={1}", AdditionalInformationForm, ExamSessionDependantsMask)
-        Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByAdditionalInformationForm", Parameters).ConfigureAwait(False)
-        Return ret
+        Return Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByAdditionalInformationForm", Parameters).ConfigureAwait(False)
     End Function
     Public Async Function GetExamSessionModelListByServiceTypeAsync(ServiceType As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
         Dim Parameters As String = String.Format("ServiceType={0}&ExamSessionDependantsMask={1}", ServiceType, ExamSessionDependantsMask)
-        Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByServiceType", Parameters).ConfigureAwait(False)
-        Return ret
+        Return Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByServiceType", Parameters).ConfigureAwait(False)
     End Function
     Public Async Function GetExamSessionModelListByVATCodeAsync(VATCode As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
         Dim Parameters As String = String.Format("VATCode={0}&ExamSessionDependantsMask={1}", VATCode, ExamSessionDependantsMask)
-        Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByVATCode", Parameters).ConfigureAwait(False)
-        Return ret
+        Return Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByVATCode", Parameters).ConfigureAwait(False)
     End Function
     Public Async Function GetExamSessionModelListByExamSessionCodeAsync(ExamSessionCode As String, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
         Dim Parameters As String = String.Format("ExamSessionCode={0}&ExamSessionDependantsMask={1}", Uri.EscapeDataString(If(ExamSessionCode, "")), ExamSessionDependantsMask)
-        Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByExamSessionCode", Parameters).ConfigureAwait(False)
-        Return ret
+        Return Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByExamSessionCode", Parameters).ConfigureAwait(False)
     End Function
     ''' <summary>
     ''' Changes are accepted only after a successful save. On failure the model keeps its change
@@ -722,33 +715,27 @@ Public Class ExamSessionProxy
     ''' </summary>
     Public Async Function GetExamSessionModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = Nothing, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
         Dim Parameters As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelList", Parameters).ConfigureAwait(False)
-        Return ret
+        Return Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelList", Parameters).ConfigureAwait(False)
     End Function
     Public Async Function GetExamSessionModelAsync(ExamSession As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelReplyContext(Of ExamSessionModel))
 
         Dim Parameters As String = String.Format("ExamSession={0}&ExamSessionDependantsMask={1}", ExamSession, ExamSessionDependantsMask)
-        Dim ret As ServerModelReplyContext(Of ExamSessionModel) = Await GetModelAsync(Of ExamSessionModel)("ExamSession", Parameters).ConfigureAwait(False)
-        Return ret
+        Return Await GetModelAsync(Of ExamSessionModel)("ExamSession", Parameters).ConfigureAwait(False)
     End Function
     Public Async Function GetExamSessionModelListByAcademicYearAsync(AcademicYear As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
         Dim Parameters As String = String.Format("AcademicYear={0}&ExamSessionDependantsMask={1}", AcademicYear, ExamSessionDependantsMask)
-        Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByAcademicYear", Parameters).ConfigureAwait(False)
-        Return ret
+        Return Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByAcademicYear", Parameters).ConfigureAwait(False)
     End Function
     Public Async Function GetExamSessionModelListByActivityLevelAsync(ActivityLevel As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
         Dim Parameters As String = String.Format("ActivityLevel={0}&ExamSessionDependantsMask={1}", ActivityLevel, ExamSessionDependantsMask)
-        Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByActivityLevel", Parameters).ConfigureAwait(False)
-        Return ret
+        Return Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByActivityLevel", Parameters).ConfigureAwait(False)
     End Function
     Public Async Function GetExamSessionModelListByActivitySectionAsync(ActivitySection As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
         Dim Parameters As String = String.Format("ActivitySection={0}&ExamSessionDependantsMask={1}", ActivitySection, ExamSessionDependantsMask)
-        Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByActivitySection", Parameters).ConfigureAwait(False)
-        Return ret
+        Return Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByActivitySection", Parameters).ConfigureAwait(False)
     End Function
     Public Async Function GetExamSessionModelListByExamBoardAsync(ExamBoard As Guid, ExamSessionDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ExamSessionModel))
         Dim Parameters As String = String.Format("ExamBoard={0}&ExamSessionDependantsMask={1}", ExamBoard, ExamSessionDependantsMask)
-        Dim ret As ServerModelListReplyContext(Of ExamSessionModel) = Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByExamBoard", Parameters).ConfigureAwait(False)
-        Return ret
+        Return Await GetModelListAsync(Of ExamSessionModel)("ExamSession/GetExamSessionModelListByExamBoard", Parameters).ConfigureAwait(False)
     End Function
 End Class

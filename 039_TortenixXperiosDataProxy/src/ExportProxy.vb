@@ -498,8 +498,7 @@ Partial Public Class ExportProxy
         'add the table based on the lookup type
         Dim sTable As String = If(Me.UseMasterDatabase, "tblExportMaster", "tblExport")
         'call the lookup with the desired predicate
-        Dim lrcLookup As ServerLKModelListReplyContext(Of LKExportModel) = Await ExportLookupAsync(String.Format("{0}.QueryID = '{1}'", sTable, QueryID))
-        Return lrcLookup
+        Return Await ExportLookupAsync(String.Format("{0}.QueryID = '{1}'", sTable, QueryID))
     End Function
     Public Async Function GetExportModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of ExportModel))
         'assemble the predicate

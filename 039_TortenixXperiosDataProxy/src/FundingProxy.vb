@@ -482,8 +482,7 @@ Public Class FundingProxy
     End Function
 
     Public Async Function GetFundingToSyncAsync(ByVal LastSyncDateTime As Date, ByVal Offset As Integer, ByVal Take As Integer, ByVal CustomerID As Guid, Owner As Guid, ByVal SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of FundingModel))
-        Dim comReply As ServerLKModelListReplyContext(Of FundingModel) = Await Me.GetToSyncAsync(Of FundingModel)("Funding", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return comReply
+        Return Await Me.GetToSyncAsync(Of FundingModel)("Funding", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
     ''' <summary>

@@ -162,8 +162,7 @@ Public Class GroupEquipmentOrderProxy
     Async Function GetGroupEquipmentOrderToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of GroupEquipmentOrderModel))
         ' ConfigureAwait(False) lets the continuation run without returning to the captured
         ' context.
-        Dim rc As ServerLKModelListReplyContext(Of GroupEquipmentOrderModel) = Await GetToSyncAsync(Of GroupEquipmentOrderModel)("GroupEquipmentOrder", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return rc
+        Return Await GetToSyncAsync(Of GroupEquipmentOrderModel)("GroupEquipmentOrder", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -171,8 +170,7 @@ Public Class GroupEquipmentOrderProxy
     ''' same upsert path.
     ''' </summary>
     Async Function UpdateGroupEquipmentOrderToSyncAsync(RecordInSync As Boolean, GroupEquipmentOrderModel As GroupEquipmentOrderModel) As Task(Of ServerReplyContext)
-        Dim rc As ServerReplyContext = Await UpdateGroupEquipmentOrderListToSyncAsync(RecordInSync, New List(Of GroupEquipmentOrderModel) From {GroupEquipmentOrderModel})
-        Return rc
+        Return Await UpdateGroupEquipmentOrderListToSyncAsync(RecordInSync, New List(Of GroupEquipmentOrderModel) From {GroupEquipmentOrderModel})
     End Function
 
     ''' <summary>

@@ -11,8 +11,7 @@ Partial Public Class GroupMemberProxy
         Dim routeName As String = "GroupMember/GetGroupMemberModelListByProgressedFrom"
 
         ' ConfigureAwait(False) resumes without the caller's synchronization context.
-        Dim reply = Await GetModelListAsync(Of GroupMemberModel)(routeName, parameter).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of GroupMemberModel)(routeName, parameter).ConfigureAwait(False)
 
     End Function
 

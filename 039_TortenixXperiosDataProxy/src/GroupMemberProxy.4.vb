@@ -15,50 +15,43 @@ Partial Public Class GroupMemberProxy : Inherits TortenixBaseProxy
         ' ConfigureAwait(False) lets the code after the await resume without the caller's
         ' synchronization context. That is acceptable here because the only remaining step is
         ' returning the reply.
-        Dim Reply = Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
     End Function
 
     Public Async Function GetGroupMemberModelListByTerm6InvoiceLineIDAsync(Term6InvoiceLineID As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
         Dim RequestUri = "GroupMember/GetGroupMemberModelListByTerm6InvoiceLineID"
         Dim Extra As String = $"Term6InvoiceLineID={Term6InvoiceLineID}"
-        Dim Reply = Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
     End Function
 
     Public Async Function GetGroupMemberModelListByGroupIDAsync(GroupID As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
         Dim RequestUri = "GroupMember/GetGroupMemberModelListByGroupID"
         Dim Extra As String = $"GroupID={GroupID}"
-        Dim Reply = Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
     End Function
 
     Public Async Function GetGroupMemberModelListByInterestSourceAsync(InterestSource As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
         Dim RequestUri = "GroupMember/GetGroupMemberModelListByInterestSource"
         Dim Extra As String = $"InterestSource={InterestSource}"
-        Dim Reply = Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
     End Function
 
     Public Async Function GetGroupMemberModelListByLeaveReasonAsync(LeaveReason As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
         Dim RequestUri = "GroupMember/GetGroupMemberModelListByLeaveReason"
         Dim Extra As String = $"LeaveReason={LeaveReason}"
-        Dim Reply = Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
     End Function
 
     Public Async Function GetGroupMemberModelListByAdditionalInformationFormAsync(AdditionalInformationForm As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
         Dim RequestUri = "GroupMember/GetGroupMemberModelListByAdditionalInformationForm"
         Dim Extra As String = $"AdditionalInformationForm={AdditionalInformationForm}"
-        Dim Reply = Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
     End Function
 
     Public Async Function GetGroupMemberModelListByPupilIDAsync(PupilID As Guid) As Task(Of ServerModelListReplyContext(Of GroupMemberModel))
         Dim RequestUri = "GroupMember/GetGroupMemberModelListByPupilID"
         Dim Extra As String = $"PupilID={PupilID}"
-        Dim Reply = Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of GroupMemberModel)(RequestUri, Extra).ConfigureAwait(False)
     End Function
 
 End Class

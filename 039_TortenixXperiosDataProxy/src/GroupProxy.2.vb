@@ -15,39 +15,33 @@ Partial Public Class GroupProxy
         ' ConfigureAwait(False) lets the continuation run without the caller's synchronization
         ' context, so a caller blocking on the task from a UI thread does not deadlock on this
         ' await.
-        Dim l_Context = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByGenre", l_Parameters).ConfigureAwait(False)
-        Return l_Context
+        Return Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByGenre", l_Parameters).ConfigureAwait(False)
     End Function
     Public Async Function GetGroupModelListByLedgerCodeAsync(LedgerCode As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
         Dim l_Parameters = $"LedgerCode={LedgerCode}&GroupDependantsMask={GroupDependantsMask}"
 
-        Dim l_Context = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByLedgerCode", l_Parameters).ConfigureAwait(False)
-        Return l_Context
+        Return Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByLedgerCode", l_Parameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetGroupModelListByAdditionalInformationFormAsync(AdditionalInformationForm As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
         Dim l_Parameters = $"AdditionalInformationForm={AdditionalInformationForm}&GroupDependantsMask={GroupDependantsMask}"
 
-        Dim l_Context = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByAdditionalInformationForm", l_Parameters).ConfigureAwait(False)
-        Return l_Context
+        Return Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByAdditionalInformationForm", l_Parameters).ConfigureAwait(False)
     End Function
     Public Async Function GetGroupModelListByReportDisciplineAsync(ReportDiscipline As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
         Dim l_Parameters = $"ReportDiscipline={ReportDiscipline}&GroupDependantsMask={GroupDependantsMask}"
 
-        Dim l_Context = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByReportDiscipline", l_Parameters).ConfigureAwait(False)
-        Return l_Context
+        Return Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByReportDiscipline", l_Parameters).ConfigureAwait(False)
     End Function
     Public Async Function GetGroupModelListByServiceTypeAsync(ServiceType As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
         Dim l_Parameters = $"ServiceType={ServiceType}&GroupDependantsMask={GroupDependantsMask}"
 
-        Dim l_Context = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByServiceType", l_Parameters).ConfigureAwait(False)
-        Return l_Context
+        Return Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByServiceType", l_Parameters).ConfigureAwait(False)
     End Function
     Public Async Function GetGroupModelListByTeacherIDAsync(TeacherID As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
         Dim l_Parameters = $"TeacherID={TeacherID}&GroupDependantsMask={GroupDependantsMask}"
 
-        Dim l_Context = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByTeacherID", l_Parameters).ConfigureAwait(False)
-        Return l_Context
+        Return Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByTeacherID", l_Parameters).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -57,8 +51,7 @@ Partial Public Class GroupProxy
     Public Async Function GetGroupModelListByVATCodeAsync(VATCode As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
         Dim l_Parameters = $"VATCode={VATCode}&GroupDependantsMask={GroupDependantsMask}"
 
-        Dim l_Context = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByVATCode", l_Parameters).ConfigureAwait(False)
-        Return l_Context
+        Return Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByVATCode", l_Parameters).ConfigureAwait(False)
     End Function
 
 End Class

@@ -189,27 +189,23 @@ Partial Public Class GroupProxy
 
 	Public Async Function ProgressGroupMembersAsync() As Task(Of ServerModelListReplyContext(Of Group_ProgressGroupMembersModel))
 		Dim getArguments As String = $""
-		Dim value = Await GetModelListAsync(Of Group_ProgressGroupMembersModel)("Group/ProgressGroupMembers", getArguments).ConfigureAwait(False)
-		Return value
+		Return Await GetModelListAsync(Of Group_ProgressGroupMembersModel)("Group/ProgressGroupMembers", getArguments).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetGroupModelListByActivitySectionAsync(ActivitySection As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
 		' Interpolated Guids use the hyphenated hexadecimal form, which needs no URL escaping.
 		Dim getArguments As String = $"ActivitySection={ActivitySection}&GroupDependantsMask={GroupDependantsMask}"
-		Dim value = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByActivitySection", getArguments).ConfigureAwait(False)
-		Return value
+		Return Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByActivitySection", getArguments).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetGroupModelListByCentreIDAsync(CentreID As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
 		Dim getArguments As String = $"CentreID={CentreID}&GroupDependantsMask={GroupDependantsMask}"
-		Dim value = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByCentreID", getArguments).ConfigureAwait(False)
-		Return value
+		Return Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByCentreID", getArguments).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetGroupModelListByDepartmentAsync(Department As Guid, GroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of GroupModel))
 		Dim getArguments As String = $"Department={Department}&GroupDependantsMask={GroupDependantsMask}"
-		Dim value = Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByDepartment", getArguments).ConfigureAwait(False)
-		Return value
+		Return Await GetModelListAsync(Of GroupModel)("Group/GetGroupModelListByDepartment", getArguments).ConfigureAwait(False)
 	End Function
 
 #End Region

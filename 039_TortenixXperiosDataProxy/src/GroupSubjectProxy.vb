@@ -110,8 +110,7 @@ Public Class GroupSubjectProxy
     ''' Single-record wrapper, so one row and a batch follow the same upsert and timestamp rules.
     ''' </summary>
     Public Async Function UpdateGroupSubjectToSyncAsync(ByVal RecordInSync As Boolean, GroupSubjectModel As GroupSubjectModel) As Task(Of ServerReplyContext)
-        Dim rtn As ServerReplyContext = Await UpdateGroupSubjectListToSyncAsync(RecordInSync, New List(Of GroupSubjectModel) From {GroupSubjectModel})
-        Return rtn
+        Return Await UpdateGroupSubjectListToSyncAsync(RecordInSync, New List(Of GroupSubjectModel) From {GroupSubjectModel})
     End Function
 
     ''' <summary>
@@ -449,8 +448,7 @@ Public Class GroupSubjectProxy
     ''' customer, owner and split mode.
     ''' </summary>
     Public Async Function GetGroupSubjectToSyncAsync(ByVal LastSyncDateTime As Date, ByVal Offset As Integer, ByVal Take As Integer, ByVal CustomerID As Guid, ByVal Owner As Guid, ByVal SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of GroupSubjectModel))
-        Dim output As ServerLKModelListReplyContext(Of GroupSubjectModel) = Await GetToSyncAsync(Of GroupSubjectModel)("GroupSubject", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return output
+        Return Await GetToSyncAsync(Of GroupSubjectModel)("GroupSubject", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
 #End Region

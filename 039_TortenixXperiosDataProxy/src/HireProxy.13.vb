@@ -19,8 +19,7 @@ Partial Public Class HireProxy
 
 		Dim TableName As String = If(UseMasterDatabase, "tblHireMaster", "tblHire")
 		Dim FilterString As String = $"{TableName}.Status in ('W','L') and {TableName}.FinishDate is Null and {TableName}.AcceptedDate is Null and {TableName}.RecordDeleted=0"
-		Dim ctx As ServerLKModelListReplyContext(Of LKHireModel) = Await HireLookupAsync(FilterString)
-		Return ctx
+		Return Await HireLookupAsync(FilterString)
 	End Function
 
 	''' <summary>

@@ -28,16 +28,14 @@ Partial Public Class HireProxy
     Public Async Function UpdateHireToSyncAsync(RecordInSync As Boolean, HireModel As HireModel) As Task(Of ServerReplyContext)
         ' Wraps the single record in a one-item list so it goes through the same list update
         ' as batch updates.
-        Dim Result As ServerReplyContext = Await Me.UpdateHireListToSyncAsync(RecordInSync, New List(Of HireModel) From {HireModel}).ConfigureAwait(False)
-        Return Result
+        Return Await Me.UpdateHireListToSyncAsync(RecordInSync, New List(Of HireModel) From {HireModel}).ConfigureAwait(False)
     End Function
 
     Public Async Function SelectPupilSummaryAsync(HireID As Guid) As Task(Of ServerModelListReplyContext(Of Hire_SelectPupilSummaryModel))
         ' A Guid formats as hex digits and hyphens only, so the query value needs no URL
         ' escaping.
         Dim Parameter As String = String.Format("HireID={0}", HireID)
-        Dim Results As ServerModelListReplyContext(Of Hire_SelectPupilSummaryModel) = Await Me.GetModelListAsync(Of Hire_SelectPupilSummaryModel)("Hire/SelectPupilSummary", Parameter).ConfigureAwait(False)
-        Return Results
+        Return Await Me.GetModelListAsync(Of Hire_SelectPupilSummaryModel)("Hire/SelectPupilSummary", Parameter).ConfigureAwait(False)
     End Function
 
 End Class

@@ -58,8 +58,7 @@ Partial Public Class HireProxy
         Dim strParams = $"SchoolID={SchoolID}"
         ' ConfigureAwait(False) lets the rest run off the caller's context. The lookups above
         ' await without it.
-        Dim colUsers As Core.ServerModelListReplyContext(Of Hire_SelectSchoolAssignedResourcesModel) = Await Me.GetModelListAsync(Of Hire_SelectSchoolAssignedResourcesModel)("Hire/SelectSchoolAssignedResources", strParams).ConfigureAwait(False)
-        Return colUsers
+        Return Await Me.GetModelListAsync(Of Hire_SelectSchoolAssignedResourcesModel)("Hire/SelectSchoolAssignedResources", strParams).ConfigureAwait(False)
     End Function
 #End Region
 

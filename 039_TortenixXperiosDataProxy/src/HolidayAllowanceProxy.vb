@@ -92,8 +92,7 @@ Public Class HolidayAllowanceProxy
     Public Function LookupSQL() As String
         Dim sTableName As String = "tblHolidayAllowance"
         If UseMasterDatabase Then sTableName &= "Master"
-        Dim sSQL As String = "Select * from " & sTableName & ""
-        Return sSQL
+        Return "Select * from " & sTableName & ""
     End Function
 
     Public Async Function UpdateHolidayAllowanceToSyncAsync(RecordInSync As Boolean, HolidayAllowanceModel As HolidayAllowanceModel) As Task(Of ServerReplyContext)

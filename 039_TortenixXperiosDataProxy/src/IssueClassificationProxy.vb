@@ -96,8 +96,7 @@ Public Class IssueClassificationProxy
         If Me.UseMasterDatabase Then
             TableName = TableName & "Master"
         End If
-        Dim SQL As String = "Select * from " & TableName & ""
-        Return SQL
+        Return "Select * from " & TableName & ""
     End Function
 
     Protected Overrides Function IsSharedTable() As Boolean
@@ -376,13 +375,11 @@ Public Class IssueClassificationProxy
     ''' </summary>
     Public Async Function GetIssueClassificationModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of models.IssueClassificationModel))
         Dim QueryString = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim ReturnObject = Await Me.GetModelListAsync(Of models.IssueClassificationModel)("IssueClassification/GetIssueClassificationModelList", QueryString).ConfigureAwait(False)
-        Return ReturnObject
+        Return Await Me.GetModelListAsync(Of models.IssueClassificationModel)("IssueClassification/GetIssueClassificationModelList", QueryString).ConfigureAwait(False)
     End Function
     Public Async Function GetIssueClassificationModelAsync(IssueClassification As Guid) As Task(Of ServerModelReplyContext(Of models.IssueClassificationModel))
         Dim QueryString = String.Format("IssueClassification={0}", IssueClassification)
-        Dim ReturnObject = Await Me.GetModelAsync(Of models.IssueClassificationModel)("IssueClassification", QueryString).ConfigureAwait(False)
-        Return ReturnObject
+        Return Await Me.GetModelAsync(Of models.IssueClassificationModel)("IssueClassification", QueryString).ConfigureAwait(False)
     End Function
     ''' <summary>
     ''' Changes are accepted only after the server reports success, so a failed model keeps its
@@ -415,8 +412,7 @@ Public Class IssueClassificationProxy
         End If
     End Function
     Public Async Function GetIssueClassificationToSyncAsync(ByVal LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of models.IssueClassificationModel))
-        Dim ReturnObject = Await Me.GetToSyncAsync(Of models.IssueClassificationModel)("IssueClassification", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return ReturnObject
+        Return Await Me.GetToSyncAsync(Of models.IssueClassificationModel)("IssueClassification", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
     ''' <summary>

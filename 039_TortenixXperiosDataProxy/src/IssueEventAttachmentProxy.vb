@@ -459,8 +459,7 @@ Public Class IssueEventAttachmentProxy
     ''' </summary>
     Public Async Function IssueEventAttachmentLookupByIssueEventIDAsync(ByVal IssueEventID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKIssueEventAttachmentModel))
         Dim TableName = If(Me.UseMasterDatabase, "tblIssueEventAttachmentMaster", "tblIssueEventAttachment")
-        Dim LKReplyContext = Await Me.IssueEventAttachmentLookupAsync(String.Format("{0}.IssueEventID = '{1}'", TableName, IssueEventID))
-        Return LKReplyContext
+        Return Await Me.IssueEventAttachmentLookupAsync(String.Format("{0}.IssueEventID = '{1}'", TableName, IssueEventID))
     End Function
 
 
@@ -477,8 +476,7 @@ Public Class IssueEventAttachmentProxy
         ' The server pages by Offset and Take. With the default Take of 10000, the second page
         ' needs Offset 10000. The Boolean is written as True or False in the query string.
         Dim RouteSuffix As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim ThisReply = Await Me.GetModelListAsync(Of IssueEventAttachmentModel)("IssueEventAttachment/GetIssueEventAttachmentModelList", RouteSuffix).ConfigureAwait(False)
-        Return ThisReply
+        Return Await Me.GetModelListAsync(Of IssueEventAttachmentModel)("IssueEventAttachment/GetIssueEventAttachmentModelList", RouteSuffix).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -487,8 +485,7 @@ Public Class IssueEventAttachmentProxy
     ''' <returns></returns>
     Public Async Function GetIssueEventAttachmentModelAsync(ByVal AttachmentID As Guid) As Task(Of ServerModelReplyContext(Of IssueEventAttachmentModel))
         Dim RouteSuffix As String = $"AttachmentID={AttachmentID}"
-        Dim ThisReply = Await Me.GetModelAsync(Of IssueEventAttachmentModel)("IssueEventAttachment", RouteSuffix).ConfigureAwait(False)
-        Return ThisReply
+        Return Await Me.GetModelAsync(Of IssueEventAttachmentModel)("IssueEventAttachment", RouteSuffix).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -497,8 +494,7 @@ Public Class IssueEventAttachmentProxy
     ''' <returns></returns>
     Public Async Function GetIssueEventAttachmentModelListByIssueEventIDAsync(ByVal IssueEventID As Guid) As Task(Of ServerModelListReplyContext(Of IssueEventAttachmentModel))
         Dim RouteSuffix As String = $"IssueEventID={IssueEventID}"
-        Dim ThisReply = Await Me.GetModelListAsync(Of IssueEventAttachmentModel)("IssueEventAttachment/GetIssueEventAttachmentModelListByIssueEventID", RouteSuffix).ConfigureAwait(False)
-        Return ThisReply
+        Return Await Me.GetModelListAsync(Of IssueEventAttachmentModel)("IssueEventAttachment/GetIssueEventAttachmentModelListByIssueEventID", RouteSuffix).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -554,8 +550,7 @@ Public Class IssueEventAttachmentProxy
     Public Async Function GetIssueEventAttachmentToSyncAsync(ByVal LastSyncDateTime As DateTime, ByVal Offset As Integer, ByVal Take As Integer, ByVal CustomerID As Guid, ByVal Owner As Guid, ByVal SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of IssueEventAttachmentModel))
         ' Fetches one page of records changed after LastSyncDateTime. Offset and Take page the
         ' results, and the customer, owner and split mode are passed through unchanged.
-        Dim ThisReply = Await GetToSyncAsync(Of IssueEventAttachmentModel)("IssueEventAttachment", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return ThisReply
+        Return Await GetToSyncAsync(Of IssueEventAttachmentModel)("IssueEventAttachment", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
 #End Region

@@ -374,14 +374,12 @@ Public Class IssueKnownProxy
 #Region "Sync"
   Public Async Function GetIssueKnownModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of IssueKnownModel))
     Dim oParameters As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-    Dim oResult As ServerModelListReplyContext(Of IssueKnownModel) = Await GetModelListAsync(Of IssueKnownModel)("IssueKnown/GetIssueKnownModelList", oParameters).ConfigureAwait(False)
-    Return oResult
+    Return Await GetModelListAsync(Of IssueKnownModel)("IssueKnown/GetIssueKnownModelList", oParameters).ConfigureAwait(False)
   End Function
 
   Public Async Function GetIssueKnownModelAsync(IssueKnown As Guid) As Task(Of ServerModelReplyContext(Of IssueKnownModel))
     Dim oParameters As String = $"IssueKnown={IssueKnown}"
-    Dim oResult As ServerModelReplyContext(Of IssueKnownModel) = Await GetModelAsync(Of IssueKnownModel)("IssueKnown", oParameters).ConfigureAwait(False)
-    Return oResult
+    Return Await GetModelAsync(Of IssueKnownModel)("IssueKnown", oParameters).ConfigureAwait(False)
   End Function
 
   Public Async Function UpdateIssueKnownModelAsync(IssueKnownModel As IssueKnownModel) As Task(Of ServerReplyContext)
@@ -408,13 +406,11 @@ Public Class IssueKnownProxy
   End Function
 
   Public Async Function GetIssueKnownToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of IssueKnownModel))
-    Dim oResult As ServerLKModelListReplyContext(Of IssueKnownModel) = Await GetToSyncAsync(Of IssueKnownModel)("IssueKnown", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-    Return oResult
+    Return Await GetToSyncAsync(Of IssueKnownModel)("IssueKnown", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
   End Function
 
   Public Async Function UpdateIssueKnownToSyncAsync(RecordInSync As Boolean, IssueKnownModel As IssueKnownModel) As Task(Of ServerReplyContext)
-    Dim oResult As ServerReplyContext = Await UpdateIssueKnownListToSyncAsync(RecordInSync, New List(Of IssueKnownModel) From {IssueKnownModel})
-    Return oResult
+    Return Await UpdateIssueKnownListToSyncAsync(RecordInSync, New List(Of IssueKnownModel) From {IssueKnownModel})
   End Function
 #End Region
 

@@ -245,16 +245,14 @@ Public Class IssueProxy
 	End Function
 
 	Public Async Function GetIssueToSyncAsync(ByVal LastSyncDateTime As Date, ByVal Offset As Integer, ByVal Take As Integer, ByVal CustomerID As Guid, ByVal Owner As Guid, ByVal SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of IssueModel))
-		Dim ReturnContext = Await GetToSyncAsync(Of IssueModel)("Issue", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-		Return ReturnContext
+		Return Await GetToSyncAsync(Of IssueModel)("Issue", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
 	End Function
 
 	''' <summary>
 	''' A single model is wrapped in a list so that it goes through the same upsert path as a batch.
 	''' </summary>
 	Public Async Function UpdateIssueToSyncAsync(ByVal RecordInSync As Boolean, ByVal IssueModel As IssueModel) As Task(Of ServerReplyContext)
-		Dim ReturnContext = Await UpdateIssueListToSyncAsync(RecordInSync, New List(Of IssueModel) From {IssueModel})
-		Return ReturnContext
+		Return Await UpdateIssueListToSyncAsync(RecordInSync, New List(Of IssueModel) From {IssueModel})
 	End Function
 
 	''' <summary>

@@ -442,8 +442,7 @@ Public Class LearningDurationProxy
 
     Public Async Function GetLearningDurationToSyncAsync(ByVal LastSyncDateTime As DateTime, ByVal Offset As Integer, ByVal Take As Integer, ByVal CustomerID As Guid, ByVal Owner As Guid, ByVal SyncSplitMode As SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of LearningDurationModel))
 
-        Dim Context = Await Me.GetToSyncAsync(Of LearningDurationModel)("LearningDuration", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return Context
+        Return Await Me.GetToSyncAsync(Of LearningDurationModel)("LearningDuration", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
 #End Region
@@ -452,7 +451,6 @@ Public Class LearningDurationProxy
     ''' timestamp rules as the list upsert.
     ''' </summary>
     Public Async Function UpdateLearningDurationToSyncAsync(ByVal RecordInSync As Boolean, ByVal LearningDurationModel As LearningDurationModel) As Task(Of ServerReplyContext)
-        Dim Response As ServerReplyContext = Await UpdateLearningDurationListToSyncAsync(RecordInSync, New List(Of LearningDurationModel) From {LearningDurationModel})
-        Return Response
+        Return Await UpdateLearningDurationListToSyncAsync(RecordInSync, New List(Of LearningDurationModel) From {LearningDurationModel})
     End Function
 End Class

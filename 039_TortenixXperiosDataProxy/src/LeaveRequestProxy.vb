@@ -150,8 +150,7 @@ Public Class LeaveRequestProxy
     ''' Wraps the single model in a list so single and bulk saves share one transaction path.
     ''' </summary>
     Public Async Function UpdateLeaveRequestToSyncAsync(RecordInSync As Boolean, LeaveRequestModel As LeaveRequestModel) As Task(Of ServerReplyContext)
-        Dim result = Await Me.UpdateLeaveRequestListToSyncAsync(RecordInSync, New List(Of LeaveRequestModel) From {LeaveRequestModel})
-        Return result
+        Return Await Me.UpdateLeaveRequestListToSyncAsync(RecordInSync, New List(Of LeaveRequestModel) From {LeaveRequestModel})
     End Function
 
     ''' <summary>
@@ -501,8 +500,7 @@ Public Class LeaveRequestProxy
     Public Async Function GetLeaveRequestModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of LeaveRequestModel))
 
         Dim argList = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim models = Await GetModelListAsync(Of LeaveRequestModel)("LeaveRequest/GetLeaveRequestModelList", argList).ConfigureAwait(False)
-        Return models
+        Return Await GetModelListAsync(Of LeaveRequestModel)("LeaveRequest/GetLeaveRequestModelList", argList).ConfigureAwait(False)
 
     End Function
 
@@ -518,8 +516,7 @@ Public Class LeaveRequestProxy
     Public Async Function GetLeaveRequestModelListByNonWorkingTimeAsync(NonWorkingTime As System.Guid) As Task(Of ServerModelListReplyContext(Of LeaveRequestModel))
 
         Dim argList = String.Format("NonWorkingTime={0}", NonWorkingTime)
-        Dim models = Await GetModelListAsync(Of LeaveRequestModel)("LeaveRequest/GetLeaveRequestModelListByNonWorkingTime", argList).ConfigureAwait(False)
-        Return models
+        Return Await GetModelListAsync(Of LeaveRequestModel)("LeaveRequest/GetLeaveRequestModelListByNonWorkingTime", argList).ConfigureAwait(False)
 
     End Function
 
@@ -576,8 +573,7 @@ Public Class LeaveRequestProxy
     ''' CustomerID, Owner and SyncSplitMode are passed through unchanged.
     ''' </summary>
     Public Async Function GetLeaveRequestToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of LeaveRequestModel))
-        Dim replyObject = Await GetToSyncAsync(Of LeaveRequestModel)("LeaveRequest", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return replyObject
+        Return Await GetToSyncAsync(Of LeaveRequestModel)("LeaveRequest", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
 #End Region

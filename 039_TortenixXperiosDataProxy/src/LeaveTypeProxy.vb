@@ -408,13 +408,11 @@ Partial Public Class LeaveTypeProxy
     ''' </summary>
     Public Async Function GetLeaveTypeModelListAsync(Optional ByVal IncludeArchive As Boolean = False, Optional ByVal Offset As Integer = 0, Optional ByVal Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of LeaveTypeModel))
         Dim QrySB As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim sror As ServerModelListReplyContext(Of LeaveTypeModel) = Await GetModelListAsync(Of LeaveTypeModel)("LeaveType/GetLeaveTypeModelList", QrySB).ConfigureAwait(False)
-        Return sror
+        Return Await GetModelListAsync(Of LeaveTypeModel)("LeaveType/GetLeaveTypeModelList", QrySB).ConfigureAwait(False)
     End Function
     Public Async Function GetLeaveTypeModelAsync(ByVal LeaveType As Guid) As Task(Of ServerModelReplyContext(Of LeaveTypeModel))
         Dim QrySB As String = String.Format("LeaveType={0}", LeaveType)
-        Dim sror As ServerModelReplyContext(Of LeaveTypeModel) = Await GetModelAsync(Of LeaveTypeModel)("LeaveType", QrySB).ConfigureAwait(False)
-        Return sror
+        Return Await GetModelAsync(Of LeaveTypeModel)("LeaveType", QrySB).ConfigureAwait(False)
     End Function
 #End Region
 #Region "Update Model"
@@ -453,8 +451,7 @@ Partial Public Class LeaveTypeProxy
 #Region "GetModelsToSync"
 
     Public Async Function GetLeaveTypeToSyncAsync(ByVal LastSyncDateTime As Date, ByVal Offset As Integer, ByVal Take As Integer, ByVal CustomerID As Guid, ByVal Owner As Guid, ByVal SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of LeaveTypeModel))
-        Dim sror As ServerLKModelListReplyContext(Of LeaveTypeModel) = Await GetToSyncAsync(Of LeaveTypeModel)("LeaveType", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return sror
+        Return Await GetToSyncAsync(Of LeaveTypeModel)("LeaveType", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 #End Region
 
@@ -465,8 +462,7 @@ Partial Public Class LeaveTypeProxy
     ''' RecordDeleted rules.
     ''' </summary>
     Public Async Function UpdateLeaveTypeToSyncAsync(ByVal RecordInSync As Boolean, ByVal LeaveTypeModel As LeaveTypeModel) As Task(Of ServerReplyContext)
-        Dim srr As ServerReplyContext = Await UpdateLeaveTypeListToSyncAsync(RecordInSync, New List(Of LeaveTypeModel) From {LeaveTypeModel})
-        Return srr
+        Return Await UpdateLeaveTypeListToSyncAsync(RecordInSync, New List(Of LeaveTypeModel) From {LeaveTypeModel})
     End Function
 #End Region
 End Class

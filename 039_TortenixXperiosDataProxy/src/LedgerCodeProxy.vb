@@ -451,8 +451,7 @@ End Sub
         ' per page, and Offset skips that many rows.
         Dim QSP As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
 
-        Dim ModelListRC As ServerModelListReplyContext(Of LedgerCodeModel) = Await GetModelListAsync(Of LedgerCodeModel)("LedgerCode/GetLedgerCodeModelList", QSP).ConfigureAwait(False)
-        Return ModelListRC
+        Return Await GetModelListAsync(Of LedgerCodeModel)("LedgerCode/GetLedgerCodeModelList", QSP).ConfigureAwait(False)
 
     End Function
 

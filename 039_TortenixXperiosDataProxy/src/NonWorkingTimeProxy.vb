@@ -138,8 +138,7 @@ Public Class NonWorkingTimeProxy
     ''' </summary>
     Public Async Function GetNonWorkingTimeModelListByAcademicYearServiceTypeAsync(AcademicYear As Guid, ServiceType As Nullable(Of Guid)) As Task(Of ServerModelListReplyContext(Of NonWorkingTimeModel))
         Dim paras As String = String.Format("AcademicYear={0}&ServiceType={1}", AcademicYear, ServiceType)
-        Dim reply As ServerModelListReplyContext(Of NonWorkingTimeModel) = Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelListByAcademicYearServiceType", paras).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelListByAcademicYearServiceType", paras).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateNonWorkingTimeModelAsync(NonWorkingTimeModel As NonWorkingTimeModel) As Task(Of ServerReplyContext)
@@ -174,13 +173,11 @@ Public Class NonWorkingTimeProxy
     ''' to fetch.
     ''' </summary>
     Public Async Function GetNonWorkingTimeToSyncAsync(LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of NonWorkingTimeModel))
-        Dim reply As ServerLKModelListReplyContext(Of NonWorkingTimeModel) = Await GetToSyncAsync(Of NonWorkingTimeModel)("NonWorkingTime", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return reply
+        Return Await GetToSyncAsync(Of NonWorkingTimeModel)("NonWorkingTime", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateNonWorkingTimeToSyncAsync(RecordInSync As Boolean, NonWorkingTimeModel As NonWorkingTimeModel) As Task(Of ServerReplyContext)
-        Dim reply As ServerReplyContext = Await UpdateNonWorkingTimeListToSyncAsync(RecordInSync, New List(Of NonWorkingTimeModel) From {NonWorkingTimeModel})
-        Return reply
+        Return Await UpdateNonWorkingTimeListToSyncAsync(RecordInSync, New List(Of NonWorkingTimeModel) From {NonWorkingTimeModel})
     End Function
 
     ''' <summary>
@@ -487,8 +484,7 @@ Public Class NonWorkingTimeProxy
     ''' </summary>
     Public Async Function NonWorkingTimeLookupByAcademicYearAsync(AcademicYear As Guid) As Task(Of ServerLKModelListReplyContext(Of LKNonWorkingTimeModel))
         Dim tblName As String = If(UseMasterDatabase, "tblNonWorkingTimeMaster", "tblNonWorkingTime")
-        Dim reply As ServerLKModelListReplyContext(Of LKNonWorkingTimeModel) = Await NonWorkingTimeLookupAsync(String.Format("{0}.AcademicYear = '{1}'", tblName, AcademicYear))
-        Return reply
+        Return Await NonWorkingTimeLookupAsync(String.Format("{0}.AcademicYear = '{1}'", tblName, AcademicYear))
     End Function
 
     ''' <summary>
@@ -496,8 +492,7 @@ Public Class NonWorkingTimeProxy
     ''' </summary>
     Public Async Function NonWorkingTimeLookupByContactIDAsync(ContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKNonWorkingTimeModel))
         Dim tblName As String = If(UseMasterDatabase, "tblNonWorkingTimeMaster", "tblNonWorkingTime")
-        Dim reply As ServerLKModelListReplyContext(Of LKNonWorkingTimeModel) = Await NonWorkingTimeLookupAsync(String.Format("{0}.ContactID = '{1}'", tblName, ContactID))
-        Return reply
+        Return Await NonWorkingTimeLookupAsync(String.Format("{0}.ContactID = '{1}'", tblName, ContactID))
     End Function
 
     ''' <summary>
@@ -505,8 +500,7 @@ Public Class NonWorkingTimeProxy
     ''' </summary>
     Public Async Function NonWorkingTimeLookupByLeaveTypeAsync(LeaveType As Guid) As Task(Of ServerLKModelListReplyContext(Of LKNonWorkingTimeModel))
         Dim tblName As String = If(UseMasterDatabase, "tblNonWorkingTimeMaster", "tblNonWorkingTime")
-        Dim reply As ServerLKModelListReplyContext(Of LKNonWorkingTimeModel) = Await NonWorkingTimeLookupAsync(String.Format("{0}.LeaveType = '{1}'", tblName, LeaveType))
-        Return reply
+        Return Await NonWorkingTimeLookupAsync(String.Format("{0}.LeaveType = '{1}'", tblName, LeaveType))
     End Function
 
     ''' <summary>
@@ -514,22 +508,19 @@ Public Class NonWorkingTimeProxy
     ''' </summary>
     Public Async Function NonWorkingTimeLookupByServiceTypeAsync(ServiceType As Guid) As Task(Of ServerLKModelListReplyContext(Of LKNonWorkingTimeModel))
         Dim tblName As String = If(UseMasterDatabase, "tblNonWorkingTimeMaster", "tblNonWorkingTime")
-        Dim reply As ServerLKModelListReplyContext(Of LKNonWorkingTimeModel) = Await NonWorkingTimeLookupAsync(String.Format("{0}.ServiceType = '{1}'", tblName, ServiceType))
-        Return reply
+        Return Await NonWorkingTimeLookupAsync(String.Format("{0}.ServiceType = '{1}'", tblName, ServiceType))
     End Function
 
     Public Async Function NonWorkingTimeLookupByAcademicYearContactIDAsync(AcademicYear As Guid, ContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKNonWorkingTimeModel))
         Dim tblName As String = If(UseMasterDatabase, "tblNonWorkingTimeMaster", "tblNonWorkingTime")
         ' Both conditions end up inside the predicate parentheses, ANDed with each other and
         ' with RecordDeleted = 0.
-        Dim reply As ServerLKModelListReplyContext(Of LKNonWorkingTimeModel) = Await NonWorkingTimeLookupAsync(String.Format(tblName & ".AcademicYear = '{0}' And " & tblName & ".ContactID = '{1}'", AcademicYear, ContactID))
-        Return reply
+        Return Await NonWorkingTimeLookupAsync(String.Format(tblName & ".AcademicYear = '{0}' And " & tblName & ".ContactID = '{1}'", AcademicYear, ContactID))
     End Function
 
     Public Async Function NonWorkingTimeLookupByAcademicYearServiceTypeAsync(AcademicYear As Guid, ServiceType As Guid) As Task(Of ServerLKModelListReplyContext(Of LKNonWorkingTimeModel))
         Dim tblName As String = If(UseMasterDatabase, "tblNonWorkingTimeMaster", "tblNonWorkingTime")
-        Dim reply As ServerLKModelListReplyContext(Of LKNonWorkingTimeModel) = Await NonWorkingTimeLookupAsync(String.Format(tblName & ".AcademicYear = '{0}' And " & tblName & ".ServiceType = '{1}'", AcademicYear, ServiceType))
-        Return reply
+        Return Await NonWorkingTimeLookupAsync(String.Format(tblName & ".AcademicYear = '{0}' And " & tblName & ".ServiceType = '{1}'", AcademicYear, ServiceType))
     End Function
 
     ''' <summary>
@@ -538,33 +529,27 @@ Public Class NonWorkingTimeProxy
     ''' </summary>
     Public Async Function GetNonWorkingTimeModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of NonWorkingTimeModel))
         Dim paras As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim reply As ServerModelListReplyContext(Of NonWorkingTimeModel) = Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelList", paras).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelList", paras).ConfigureAwait(False)
     End Function
     Public Async Function GetNonWorkingTimeModelAsync(NonWorkingTime As Guid) As Task(Of ServerModelReplyContext(Of NonWorkingTimeModel))
         Dim paras As String = String.Format("NonWorkingTime={0}", NonWorkingTime)
-        Dim reply As ServerModelReplyContext(Of NonWorkingTimeModel) = Await GetModelAsync(Of NonWorkingTimeModel)("NonWorkingTime", paras).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelAsync(Of NonWorkingTimeModel)("NonWorkingTime", paras).ConfigureAwait(False)
     End Function
     Public Async Function GetNonWorkingTimeModelListByAcademicYearAsync(AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of NonWorkingTimeModel))
         Dim paras As String = String.Format("AcademicYear={0}", AcademicYear)
-        Dim reply As ServerModelListReplyContext(Of NonWorkingTimeModel) = Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelListByAcademicYear", paras).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelListByAcademicYear", paras).ConfigureAwait(False)
     End Function
     Public Async Function GetNonWorkingTimeModelListByContactIDAsync(ContactID As Guid) As Task(Of ServerModelListReplyContext(Of NonWorkingTimeModel))
         Dim paras As String = String.Format("ContactID={0}", ContactID)
-        Dim reply As ServerModelListReplyContext(Of NonWorkingTimeModel) = Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelListByContactID", paras).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelListByContactID", paras).ConfigureAwait(False)
     End Function
     Public Async Function GetNonWorkingTimeModelListByLeaveTypeAsync(LeaveType As Guid) As Task(Of ServerModelListReplyContext(Of NonWorkingTimeModel))
         Dim paras As String = String.Format("LeaveType={0}", LeaveType)
-        Dim reply As ServerModelListReplyContext(Of NonWorkingTimeModel) = Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelListByLeaveType", paras).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelListByLeaveType", paras).ConfigureAwait(False)
     End Function
     Public Async Function GetNonWorkingTimeModelListByServiceTypeAsync(ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of NonWorkingTimeModel))
         Dim paras As String = String.Format("ServiceType={0}", ServiceType)
-        Dim reply As ServerModelListReplyContext(Of NonWorkingTimeModel) = Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelListByServiceType", paras).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelListByServiceType", paras).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -572,8 +557,7 @@ Public Class NonWorkingTimeProxy
     ''' </summary>
     Public Async Function GetNonWorkingTimeModelListByAcademicYearContactIDAsync(AcademicYear As Guid, ContactID As Nullable(Of Guid)) As Task(Of ServerModelListReplyContext(Of NonWorkingTimeModel))
         Dim paras As String = String.Format("AcademicYear={0}&ContactID={1}", AcademicYear, ContactID)
-        Dim reply As ServerModelListReplyContext(Of NonWorkingTimeModel) = Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelListByAcademicYearContactID", paras).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of NonWorkingTimeModel)("NonWorkingTime/GetNonWorkingTimeModelListByAcademicYearContactID", paras).ConfigureAwait(False)
     End Function
 
 End Class

@@ -154,8 +154,7 @@ Public Class NoteOfInterestAreaProxy
     ''' </summary>
     Public Async Function UpdateNoteOfInterestAreaToSyncAsync(ByVal RecordInSync As Boolean, ByVal NoteOfInterestAreaModel As Models.NoteOfInterestAreaModel) As Task(Of ServerReplyContext)
 
-        Dim prc = Await UpdateNoteOfInterestAreaListToSyncAsync(RecordInSync, New List(Of Models.NoteOfInterestAreaModel) From {NoteOfInterestAreaModel})
-        Return prc
+        Return Await UpdateNoteOfInterestAreaListToSyncAsync(RecordInSync, New List(Of Models.NoteOfInterestAreaModel) From {NoteOfInterestAreaModel})
 
     End Function
 

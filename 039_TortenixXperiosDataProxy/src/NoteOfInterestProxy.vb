@@ -116,20 +116,17 @@ Public Class NoteOfInterestProxy
 
   Public Async Function SelectByContactIDAsync(ContactID As Guid) As Task(Of ServerModelListReplyContext(Of NoteOfInterest_SelectByContactIDModel))
     Dim parms = $"ContactID={ContactID}"
-    Dim FunctionResult = Await Me.GetModelListAsync(Of NoteOfInterest_SelectByContactIDModel)("NoteOfInterest/SelectByContactID", parms).ConfigureAwait(False)
-    Return FunctionResult
+    Return Await Me.GetModelListAsync(Of NoteOfInterest_SelectByContactIDModel)("NoteOfInterest/SelectByContactID", parms).ConfigureAwait(False)
   End Function
 
   Public Async Function GetNoteOfInterestToSyncAsync(LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of NoteOfInterestModel))
-    Dim GetToSyncReply = Await Me.GetToSyncAsync(Of NoteOfInterestModel)("NoteOfInterest", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-    Return GetToSyncReply
+    Return Await Me.GetToSyncAsync(Of NoteOfInterestModel)("NoteOfInterest", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
   End Function
 
   Public Async Function UpdateNoteOfInterestToSyncAsync(RecordInSync As Boolean, NoteOfInterestModel As NoteOfInterestModel) As Task(Of ServerReplyContext)
     ' A single model goes through the list path, so it gets the same check, insert-or-update and
     ' transaction handling.
-    Dim returnReply = Await Me.UpdateNoteOfInterestListToSyncAsync(RecordInSync, New List(Of NoteOfInterestModel) From {NoteOfInterestModel})
-    Return returnReply
+    Return Await Me.UpdateNoteOfInterestListToSyncAsync(RecordInSync, New List(Of NoteOfInterestModel) From {NoteOfInterestModel})
   End Function
 
   Public Async Function UpdateNoteOfInterestListToSyncAsync(RecordInSync As Boolean, NoteOfInterestModels As List(Of NoteOfInterestModel)) As Task(Of ServerReplyContext)
@@ -422,38 +419,32 @@ Public Class NoteOfInterestProxy
 
   Public Async Function NoteOfInterestLookupByContactIDAsync(ContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKNoteOfInterestModel))
     Dim tableName = If(Me.UseMasterDatabase, "tblNoteOfInterestMaster", "tblNoteOfInterest")
-    Dim lookupReply = Await Me.NoteOfInterestLookupAsync(String.Format("{0}.ContactID = '{1}'", tableName, ContactID))
-    Return lookupReply
+    Return Await Me.NoteOfInterestLookupAsync(String.Format("{0}.ContactID = '{1}'", tableName, ContactID))
   End Function
 
   Public Async Function NoteOfInterestLookupByNoteOfInterestAreaAsync(NoteOfInterestArea As Guid) As Task(Of ServerLKModelListReplyContext(Of LKNoteOfInterestModel))
     Dim tableName = If(Me.UseMasterDatabase, "tblNoteOfInterestMaster", "tblNoteOfInterest")
-    Dim lookupReply = Await Me.NoteOfInterestLookupAsync(String.Format("{0}.NoteOfInterestArea = '{1}'", tableName, NoteOfInterestArea))
-    Return lookupReply
+    Return Await Me.NoteOfInterestLookupAsync(String.Format("{0}.NoteOfInterestArea = '{1}'", tableName, NoteOfInterestArea))
   End Function
 
   Public Async Function GetNoteOfInterestModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of NoteOfInterestModel))
     Dim parms = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-    Dim FunctionResult = Await Me.GetModelListAsync(Of NoteOfInterestModel)("NoteOfInterest/GetNoteOfInterestModelList", parms).ConfigureAwait(False)
-    Return FunctionResult
+    Return Await Me.GetModelListAsync(Of NoteOfInterestModel)("NoteOfInterest/GetNoteOfInterestModelList", parms).ConfigureAwait(False)
   End Function
 
   Public Async Function GetNoteOfInterestModelAsync(NoteOfInterest As Guid) As Task(Of ServerModelReplyContext(Of NoteOfInterestModel))
     Dim parms = $"NoteOfInterest={NoteOfInterest}"
-    Dim FunctionResult = Await Me.GetModelAsync(Of NoteOfInterestModel)("NoteOfInterest", parms).ConfigureAwait(False)
-    Return FunctionResult
+    Return Await Me.GetModelAsync(Of NoteOfInterestModel)("NoteOfInterest", parms).ConfigureAwait(False)
   End Function
 
   Public Async Function GetNoteOfInterestModelListByContactIDAsync(ContactID As Guid) As Task(Of ServerModelListReplyContext(Of NoteOfInterestModel))
     Dim parms = $"ContactID={ContactID}"
-    Dim FunctionResult = Await Me.GetModelListAsync(Of NoteOfInterestModel)("NoteOfInterest/GetNoteOfInterestModelListByContactID", parms).ConfigureAwait(False)
-    Return FunctionResult
+    Return Await Me.GetModelListAsync(Of NoteOfInterestModel)("NoteOfInterest/GetNoteOfInterestModelListByContactID", parms).ConfigureAwait(False)
   End Function
 
   Public Async Function GetNoteOfInterestModelListByNoteOfInterestAreaAsync(NoteOfInterestArea As Guid) As Task(Of ServerModelListReplyContext(Of NoteOfInterestModel))
     Dim parms = $"NoteOfInterestArea={NoteOfInterestArea}"
-    Dim FunctionResult = Await Me.GetModelListAsync(Of NoteOfInterestModel)("NoteOfInterest/GetNoteOfInterestModelListByNoteOfInterestArea", parms).ConfigureAwait(False)
-    Return FunctionResult
+    Return Await Me.GetModelListAsync(Of NoteOfInterestModel)("NoteOfInterest/GetNoteOfInterestModelListByNoteOfInterestArea", parms).ConfigureAwait(False)
   End Function
 
   Public Async Function UpdateNoteOfInterestModelAsync(NoteOfInterestModel As NoteOfInterestModel) As Task(Of ServerReplyContext)

@@ -157,8 +157,7 @@ Public Class PayScalePointProxy
 	Public Async Function UpdatePayScalePointToSyncAsync(RecordInSync As Boolean, PayScalePointModel As PayScalePointModel) As Task(Of ServerReplyContext)
 		' A single model goes through the list path, so it gets the same transaction and the same
 		' update-or-insert rule.
-		Dim Result As ServerReplyContext = Await UpdatePayScalePointListToSyncAsync(RecordInSync, New List(Of PayScalePointModel) From {PayScalePointModel})
-		Return Result
+		Return Await UpdatePayScalePointListToSyncAsync(RecordInSync, New List(Of PayScalePointModel) From {PayScalePointModel})
 	End Function
 
 	''' <summary>
@@ -490,8 +489,7 @@ Public Class PayScalePointProxy
 		Dim TableName As String = If(UseMasterDatabase = True, "tblPayScalePointMaster", "tblPayScalePoint")
 		' Same filter pattern as PayScalePointLookupItemAsync, but every matching row is returned,
 		' ordered as in PayScalePointLookupAsync.
-		Dim lookupResult = Await PayScalePointLookupAsync($"{TableName}.PayScale = '{PayScale}'")
-		Return lookupResult
+		Return Await PayScalePointLookupAsync($"{TableName}.PayScale = '{PayScale}'")
 	End Function
 
 	''' <summary>

@@ -112,8 +112,7 @@ Public Class PayScaleProxy
         If Me.UseMasterDatabase Then
             TableName += "Master"
         End If
-        Dim strSQL As String = "Select * from " & TableName & ""
-        Return strSQL
+        Return "Select * from " & TableName & ""
 
 
     End Function
@@ -480,8 +479,7 @@ Public Class PayScaleProxy
     Public Async Function UpdatePayScaleToSyncAsync(RecordInSync As Boolean, PayScaleModel As PayScaleModel) As Task(Of ServerReplyContext)
         ' Wraps the single model in a list, so it follows the same update-or-insert and timestamp
         ' rules.
-        Dim ReplyContext As ServerReplyContext = Await UpdatePayScaleListToSyncAsync(RecordInSync, New List(Of PayScaleModel) From {PayScaleModel})
-        Return ReplyContext
+        Return Await UpdatePayScaleListToSyncAsync(RecordInSync, New List(Of PayScaleModel) From {PayScaleModel})
     End Function
 
 End Class

@@ -119,8 +119,7 @@ Partial Public Class PaymentScheduleLineProxy
             TableName &= "Master"
         End If
         'Build the complete SQL query with the selected select fields
-        Dim strSQL As String = "Select * from " & TableName & ""
-        Return strSQL
+        Return "Select * from " & TableName & ""
     End Function
 
 #End Region
@@ -534,8 +533,7 @@ Partial Public Class PaymentScheduleLineProxy
 
         ' Sync reads are paged by Offset and Take from LastSyncDateTime, split according to
         ' SyncSplitMode, and scoped to CustomerID and Owner.
-        Dim rc As ServerLKModelListReplyContext(Of Models.PaymentScheduleLineModel) = Await GetToSyncAsync(Of Models.PaymentScheduleLineModel)("PaymentScheduleLine", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return rc
+        Return Await GetToSyncAsync(Of Models.PaymentScheduleLineModel)("PaymentScheduleLine", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 #End Region
 

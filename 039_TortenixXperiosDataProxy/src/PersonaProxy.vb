@@ -102,8 +102,7 @@ Public Class PersonaProxy
     If UseMasterDatabase = True Then
       TableName &= "Master"
     End If
-    Dim SQL As String = "Select * from " & TableName & ""
-    Return SQL
+    Return "Select * from " & TableName & ""
 
   End Function
   Public Async Function UpdatePersonaListToSyncAsync(RecordInSync As Boolean, PersonaModels As List(Of PersonaModel)) As Task(Of ServerReplyContext)

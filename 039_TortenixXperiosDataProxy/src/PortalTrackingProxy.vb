@@ -13,35 +13,30 @@ Public Class PortalTrackingProxy
     ''' </summary>
     Public Overloads Async Function InsertRecordAndUpdatePreviousDurationAsync(ZendevioID As Guid, SessionID As String, PageUrl As String) As Task(Of ServerModelListReplyContext(Of PortalTracking_InsertRecordAndUpdatePreviousDurationModel))
         Dim Params As String = String.Format("ZendevioID={0}&SessionID={1}&PageUrl={2}", ZendevioID, Uri.EscapeDataString(If(SessionID, "")), Uri.EscapeDataString(If(PageUrl, "")))
-        Dim Reply As ServerModelListReplyContext(Of PortalTracking_InsertRecordAndUpdatePreviousDurationModel) = Await GetModelListAsync(Of PortalTracking_InsertRecordAndUpdatePreviousDurationModel)("PortalTracking/InsertRecordAndUpdatePreviousDuration", Params).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of PortalTracking_InsertRecordAndUpdatePreviousDurationModel)("PortalTracking/InsertRecordAndUpdatePreviousDuration", Params).ConfigureAwait(False)
     End Function
 
     Public Overloads Async Function GetPortalTrackingModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of PortalTrackingModel))
         ' Defaults fetch the first 10000 records; the next page is Offset=10000, Take=10000.
         Dim Params As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim Reply As ServerModelListReplyContext(Of PortalTrackingModel) = Await GetModelListAsync(Of PortalTrackingModel)("PortalTracking/GetPortalTrackingModelList", Params).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of PortalTrackingModel)("PortalTracking/GetPortalTrackingModelList", Params).ConfigureAwait(False)
     End Function
 
     Public Overloads Async Function GetPortalTrackingModelAsync(PortalTracking As Guid) As Task(Of ServerModelReplyContext(Of PortalTrackingModel))
         Dim Params As String = String.Format("PortalTracking={0}", PortalTracking)
-        Dim Reply As ServerModelReplyContext(Of PortalTrackingModel) = Await GetModelAsync(Of PortalTrackingModel)("PortalTracking", Params).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelAsync(Of PortalTrackingModel)("PortalTracking", Params).ConfigureAwait(False)
     End Function
 
     Public Overloads Async Function GetPortalTrackingModelListBySchoolbleIDAsync(SchoolbleID As Guid?) As Task(Of ServerModelListReplyContext(Of PortalTrackingModel))
         ' When SchoolbleID is Nothing, String.Format writes an empty value, giving
         ' "SchoolbleID=".
         Dim Params As String = String.Format("SchoolbleID={0}", SchoolbleID)
-        Dim Reply As ServerModelListReplyContext(Of PortalTrackingModel) = Await GetModelListAsync(Of PortalTrackingModel)("PortalTracking/GetPortalTrackingModelListBySchoolbleID", Params).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of PortalTrackingModel)("PortalTracking/GetPortalTrackingModelListBySchoolbleID", Params).ConfigureAwait(False)
     End Function
 
     Public Overloads Async Function GetPortalTrackingModelListByIPAddressAsync(IPAddress As String) As Task(Of ServerModelListReplyContext(Of PortalTrackingModel))
         Dim Params As String = String.Format("IPAddress={0}", Uri.EscapeDataString(If(IPAddress, "")))
-        Dim Reply As ServerModelListReplyContext(Of PortalTrackingModel) = Await GetModelListAsync(Of PortalTrackingModel)("PortalTracking/GetPortalTrackingModelListByIPAddress", Params).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of PortalTrackingModel)("PortalTracking/GetPortalTrackingModelListByIPAddress", Params).ConfigureAwait(False)
     End Function
 
     Public Overloads Async Function UpdatePortalTrackingModelAsync(PortalTrackingModel As PortalTrackingModel) As Task(Of ServerReplyContext)

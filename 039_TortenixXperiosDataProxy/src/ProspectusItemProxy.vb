@@ -179,23 +179,20 @@ Partial Public Class ProspectusItemProxy
 	End Function
 	Public Async Function SelectByResourcePurchaseServiceTypeAsync(LanguageCode As String, AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of ProspectusItem_SelectByResourcePurchaseServiceTypeModel))
 		Dim querystring As String = $"LanguageCode={Uri.EscapeDataString(If(LanguageCode, ""))}&AcademicYear={AcademicYear}"
-		Dim retval = Await GetModelListAsync(Of ProspectusItem_SelectByResourcePurchaseServiceTypeModel)("ProspectusItem/SelectByResourcePurchaseServiceType", querystring).ConfigureAwait(False)
-		Return retval
+		Return Await GetModelListAsync(Of ProspectusItem_SelectByResourcePurchaseServiceTypeModel)("ProspectusItem/SelectByResourcePurchaseServiceType", querystring).ConfigureAwait(False)
 	End Function
 	''' <summary>
 	''' Take limits one page to 10000 items by default. Use Offset to read past that.
 	''' </summary>
 	Public Async Function GetProspectusItemModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of ProspectusItemModel))
 		Dim querystring As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-		Dim retval = Await GetModelListAsync(Of ProspectusItemModel)("ProspectusItem/GetProspectusItemModelList", querystring).ConfigureAwait(False)
-		Return retval
+		Return Await GetModelListAsync(Of ProspectusItemModel)("ProspectusItem/GetProspectusItemModelList", querystring).ConfigureAwait(False)
 	End Function
 	''' <summary>
 	''' ProspectusItemDependantsMask is passed to the service unchanged.
 	''' </summary>
 	Public Async Function GetProspectusItemModelAsync(ProspectusItem As Guid, ProspectusItemDependantsMask As Integer) As Task(Of ServerModelReplyContext(Of ProspectusItemModel))
 		Dim querystring As String = $"ProspectusItem={ProspectusItem}&ProspectusItemDependantsMask={ProspectusItemDependantsMask}"
-		Dim retval = Await GetModelAsync(Of ProspectusItemModel)("ProspectusItem", querystring).ConfigureAwait(False)
-		Return retval
+		Return Await GetModelAsync(Of ProspectusItemModel)("ProspectusItem", querystring).ConfigureAwait(False)
 	End Function
 End Class

@@ -15,8 +15,7 @@ Partial Public Class TeacherProxy
 
 		' ConfigureAwait(False) lets the rest of this method run off the caller's context.
 		' That is harmless here because the method only returns the result afterwards.
-		Dim Result As ServerModelListReplyContext(Of Teacher_SelectAgreementsByTeacherContractModel) = Await GetModelListAsync(Of Teacher_SelectAgreementsByTeacherContractModel)("Teacher/SelectAgreementsByTeacherContract", QueryString).ConfigureAwait(False)
-		Return Result
+		Return Await GetModelListAsync(Of Teacher_SelectAgreementsByTeacherContractModel)("Teacher/SelectAgreementsByTeacherContract", QueryString).ConfigureAwait(False)
 	End Function
 
 	''' <summary>
@@ -26,15 +25,13 @@ Partial Public Class TeacherProxy
 	Public Async Function GetTeacherModelListByJobRoleAsync(JobRole As Guid, TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
 		Dim QueryString As String = $"JobRole={JobRole}&TeacherDependantsMask={TeacherDependantsMask}"
 
-		Dim Result As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByJobRole", QueryString).ConfigureAwait(False)
-		Return Result
+		Return Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByJobRole", QueryString).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetTeacherModelListByPayReferenceAsync(PayReference As String, TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
 		Dim QueryString As String = $"PayReference={Uri.EscapeDataString(If(PayReference, ""))}&TeacherDependantsMask={TeacherDependantsMask}"
 
-		Dim Result As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByPayReference", QueryString).ConfigureAwait(False)
-		Return Result
+		Return Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByPayReference", QueryString).ConfigureAwait(False)
 	End Function
 
 	''' <summary>
@@ -43,21 +40,18 @@ Partial Public Class TeacherProxy
 	Public Async Function GetTeacherModelListByContactNameContactIDAsync(ContactName As String, ContactID As Guid, TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
 		Dim QueryString As String = $"ContactName={Uri.EscapeDataString(If(ContactName, ""))}&ContactID={ContactID}&TeacherDependantsMask={TeacherDependantsMask}"
 
-		Dim Result As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByContactNameContactID", QueryString).ConfigureAwait(False)
-		Return Result
+		Return Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByContactNameContactID", QueryString).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetTeacherModelListByLastNameContactIDAsync(LastName As String, ContactID As Guid, TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
 		Dim QueryString As String = $"LastName={Uri.EscapeDataString(If(LastName, ""))}&ContactID={ContactID}&TeacherDependantsMask={TeacherDependantsMask}"
 
-		Dim Result As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByLastNameContactID", QueryString).ConfigureAwait(False)
-		Return Result
+		Return Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByLastNameContactID", QueryString).ConfigureAwait(False)
 	End Function
 
 	Public Async Function GetTeacherModelListByPostCodeAsync(PostCode As String, TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
 		Dim QueryString As String = $"PostCode={Uri.EscapeDataString(If(PostCode, ""))}&TeacherDependantsMask={TeacherDependantsMask}"
 
-		Dim Result As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByPostCode", QueryString).ConfigureAwait(False)
-		Return Result
+		Return Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelListByPostCode", QueryString).ConfigureAwait(False)
 	End Function
 End Class

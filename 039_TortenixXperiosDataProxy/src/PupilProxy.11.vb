@@ -20,15 +20,13 @@ Partial Public Class PupilProxy
         ' A Guid formats as hyphenated hex and cannot contain a quote, so it needs no escaping
         ' here.
         Dim sfilter As String = String.Format("{0}.Contact1RelationshipType = '{1}'", PupilTable, Contact1RelationshipType)
-        Dim Result = Await PupilLookupAsync(sfilter)
-        Return Result
+        Return Await PupilLookupAsync(sfilter)
     End Function
 
     Public Async Function PupilLookupByContact2RelationshipTypeAsync(Contact2RelationshipType As Guid) As Task(Of Core.ServerLKModelListReplyContext(Of Models.LKPupilModel))
         Dim PupilTable As String = If(UseMasterDatabase, "tblPupilMaster", "tblPupil")
         Dim sfilter As String = String.Format("{0}.Contact2RelationshipType = '{1}'", PupilTable, Contact2RelationshipType)
-        Dim Result = Await PupilLookupAsync(sfilter)
-        Return Result
+        Return Await PupilLookupAsync(sfilter)
     End Function
 
     Public Async Function PupilLookupByPupilNoAsync(PupilNo As Integer) As Task(Of Core.ServerLKModelListReplyContext(Of Models.LKPupilModel))
@@ -36,8 +34,7 @@ Partial Public Class PupilProxy
         ' The integer is still written as a quoted literal, e.g. 42 with the local table gives
         ' tblPupil.PupilNo = '42'.
         Dim sfilter As String = String.Format(PupilTable & ".PupilNo = '{0}'", PupilNo)
-        Dim Result = Await PupilLookupAsync(sfilter)
-        Return Result
+        Return Await PupilLookupAsync(sfilter)
     End Function
 
     Public Async Function PupilLookupByContactNameContactIDAsync(ContactName As String, ContactID As Guid) As Task(Of Core.ServerLKModelListReplyContext(Of Models.LKPupilModel))
@@ -45,23 +42,20 @@ Partial Public Class PupilProxy
         ' Single quotes in the name are doubled so a value like O'Brien stays inside the quoted
         ' literal instead of ending it early.
         Dim sfilter As String = String.Format("ContactName = '{0}' And ContactID = '{1}'", Replace(ContactName, "'", "''"), ContactID)
-        Dim Result = Await PupilLookupAsync(sfilter)
-        Return Result
+        Return Await PupilLookupAsync(sfilter)
     End Function
 
     Public Async Function PupilLookupByLastNameContactIDAsync(LastName As String, ContactID As Guid) As Task(Of Core.ServerLKModelListReplyContext(Of Models.LKPupilModel))
         Dim PupilTable As String = If(UseMasterDatabase, "tblPupilMaster", "tblPupil")
         Dim sfilter As String = String.Format("LastName = '{0}' And ContactID = '{1}'", Replace(LastName, "'", "''"), ContactID)
-        Dim Result = Await PupilLookupAsync(sfilter)
-        Return Result
+        Return Await PupilLookupAsync(sfilter)
     End Function
 
 
     Public Async Function PupilLookupByPostCodeAsync(PostCode As String) As Task(Of Core.ServerLKModelListReplyContext(Of Models.LKPupilModel))
         Dim PupilTable As String = If(UseMasterDatabase, "tblPupilMaster", "tblPupil")
         Dim sfilter As String = String.Format("PostCode = '{0}'", Replace(PostCode, "'", "''"))
-        Dim Result = Await PupilLookupAsync(sfilter)
-        Return Result
+        Return Await PupilLookupAsync(sfilter)
     End Function
 #End Region
 End Class

@@ -15,8 +15,7 @@ Partial Public Class PupilProxy
         ' GUID text is only hex digits and hyphens, so it goes into the query string without
         ' escaping.
         Dim parameters As String = $"PupilID={PupilID}&NewDebtor={NewDebtor}"
-        Dim retVal = Await GetObjectAsync(Of Boolean)("Pupil/Pupil_ChangeDebtor", parameters).ConfigureAwait(False)
-        Return retVal
+        Return Await GetObjectAsync(Of Boolean)("Pupil/Pupil_ChangeDebtor", parameters).ConfigureAwait(False)
     End Function
 
 #Region "Local"
@@ -154,8 +153,7 @@ Partial Public Class PupilProxy
     ''' </summary>
     Public Async Function SplitIntoDebtorAsync(ByVal PupilID As Guid) As Task(Of ServerModelListReplyContext(Of Pupil_SplitIntoDebtorModel))
         Dim parameters As String = $"PupilID={PupilID}"
-        Dim retVal = Await GetModelListAsync(Of Pupil_SplitIntoDebtorModel)("Pupil/SplitIntoDebtor", parameters).ConfigureAwait(False)
-        Return retVal
+        Return Await GetModelListAsync(Of Pupil_SplitIntoDebtorModel)("Pupil/SplitIntoDebtor", parameters).ConfigureAwait(False)
     End Function
 
 

@@ -374,15 +374,13 @@ Partial Public Class PupilSchoolProxy
         Dim TableName As String = "tblPupilSchool"
         If UseMasterDatabase = True Then TableName &= "Master"
         Dim pred As String = String.Format("{0}.PupilID = '{1}'", TableName, PupilID)
-        Dim LookupListReply As ServerLKModelListReplyContext(Of LKPupilSchoolModel) = Await PupilSchoolLookupAsync(pred)
-        Return LookupListReply
+        Return Await PupilSchoolLookupAsync(pred)
     End Function
     Public Async Function PupilSchoolLookupBySchoolIDAsync(SchoolID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKPupilSchoolModel))
         Dim TableName As String = "tblPupilSchool"
         If UseMasterDatabase = True Then TableName &= "Master"
         Dim pred As String = String.Format("{0}.SchoolID = '{1}'", TableName, SchoolID)
-        Dim LookupListReply As ServerLKModelListReplyContext(Of LKPupilSchoolModel) = Await PupilSchoolLookupAsync(pred)
-        Return LookupListReply
+        Return Await PupilSchoolLookupAsync(pred)
     End Function
     Public Async Function PupilSchoolLookupByPupilIDStartDateAsync(PupilID As Guid, StartDate As Date) As Task(Of ServerLKModelListReplyContext(Of LKPupilSchoolModel))
         Dim TableName As String = "tblPupilSchool"
@@ -390,8 +388,7 @@ Partial Public Class PupilSchoolProxy
         ' StartDate is formatted as passed, with no ToLocalTime. It matches only when the caller
         ' supplies the same local-time value that was stored, to the millisecond.
         Dim pred As String = String.Format(TableName & ".PupilID = '{0}' And " & TableName & ".StartDate = '{1:yyyy-MM-dd HH:mm:ss.fff}'", PupilID, StartDate)
-        Dim LookupListReply As ServerLKModelListReplyContext(Of LKPupilSchoolModel) = Await PupilSchoolLookupAsync(pred)
-        Return LookupListReply
+        Return Await PupilSchoolLookupAsync(pred)
     End Function
 
     ''' <summary>

@@ -20,8 +20,7 @@ Partial Public Class PurchaseProxy
 		Dim MBName As String = If(UseMasterDatabase, "tblPurchaseMaster", "tblPurchase")
 		' The Guid is written in its default hyphenated form inside single quotes, e.g.
 		' ResourceType = '3f2504e0-4f89-11d3-9a0c-0305e82c3301'.
-		Dim Results As ServerLKModelListReplyContext(Of LKPurchaseModel) = Await PurchaseLookupAsync($"{MBName}.ResourceType = '{ResourceType}'")
-		Return Results
+		Return Await PurchaseLookupAsync($"{MBName}.ResourceType = '{ResourceType}'")
 	End Function
 	''' <summary>
 	''' PurchaseLookupByServiceTypeAsync
@@ -32,8 +31,7 @@ Partial Public Class PurchaseProxy
 		' Same table choice as the resource type lookup, so all three lookups agree on master
 		' or local.
 		Dim MBName As String = If(UseMasterDatabase, "tblPurchaseMaster", "tblPurchase")
-		Dim Results As ServerLKModelListReplyContext(Of LKPurchaseModel) = Await PurchaseLookupAsync($"{MBName}.ServiceType = '{ServiceType}'")
-		Return Results
+		Return Await PurchaseLookupAsync($"{MBName}.ServiceType = '{ServiceType}'")
 	End Function
 	''' <summary>
 	''' PurchaseLookupByVATCodeAsync
@@ -42,8 +40,7 @@ Partial Public Class PurchaseProxy
 	''' <returns></returns>
 	Public Async Function PurchaseLookupByVATCodeAsync(ByVal VATCode As Guid) As Task(Of ServerLKModelListReplyContext(Of LKPurchaseModel))
 		Dim MBName As String = If(UseMasterDatabase, "tblPurchaseMaster", "tblPurchase")
-		Dim Results As ServerLKModelListReplyContext(Of LKPurchaseModel) = Await PurchaseLookupAsync($"{MBName}.VATCode = '{VATCode}'")
-		Return Results
+		Return Await PurchaseLookupAsync($"{MBName}.VATCode = '{VATCode}'")
 	End Function
 
 	''' <summary>
@@ -57,8 +54,7 @@ Partial Public Class PurchaseProxy
 		Dim queryString As String = $"PurchaseID={PurchaseID}"
 		' ConfigureAwait(False) lets the continuation run off the caller's context, because
 		' only the reply is passed back.
-		Dim CurrentModel As ServerModelReplyContext(Of PurchaseModel) = Await GetModelAsync(Of PurchaseModel)("Purchase", queryString).ConfigureAwait(False)
-		Return CurrentModel
+		Return Await GetModelAsync(Of PurchaseModel)("Purchase", queryString).ConfigureAwait(False)
 	End Function
 
 	''' <summary>
@@ -69,8 +65,7 @@ Partial Public Class PurchaseProxy
 
 		' The route names the filter action on the Purchase controller; the key in queryString
 		' must match that action's parameter name.
-		Dim RetVal As ServerModelListReplyContext(Of PurchaseModel) = Await GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByAcademicYear", queryString).ConfigureAwait(False)
-		Return RetVal
+		Return Await GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByAcademicYear", queryString).ConfigureAwait(False)
 	End Function
 
 	''' <summary>
@@ -79,8 +74,7 @@ Partial Public Class PurchaseProxy
 	Public Async Function GetPurchaseModelListByActivityRateAsync(ByVal ActivityRate As Guid) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
 		Dim queryString As String = $"ActivityRate={ActivityRate}"
 
-		Dim RetVal As ServerModelListReplyContext(Of PurchaseModel) = Await GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByActivityRate", queryString).ConfigureAwait(False)
-		Return RetVal
+		Return Await GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByActivityRate", queryString).ConfigureAwait(False)
 	End Function
 
 	''' <summary>
@@ -89,8 +83,7 @@ Partial Public Class PurchaseProxy
 	Public Async Function GetPurchaseModelListByBookerAsync(ByVal Booker As Guid) As Task(Of ServerModelListReplyContext(Of PurchaseModel))
 		Dim queryString As String = $"Booker={Booker}"
 
-		Dim RetVal As ServerModelListReplyContext(Of PurchaseModel) = Await GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByBooker", queryString).ConfigureAwait(False)
-		Return RetVal
+		Return Await GetModelListAsync(Of PurchaseModel)("Purchase/GetPurchaseModelListByBooker", queryString).ConfigureAwait(False)
 	End Function
 
 End Class

@@ -560,8 +560,7 @@ Public Class RegisterKeyProxy
     End Function
 
     Public Async Function GetRegisterKeyToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of RegisterKeyModel))
-        Dim syncReply = Await Me.GetToSyncAsync(Of RegisterKeyModel)("RegisterKey", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return syncReply
+        Return Await Me.GetToSyncAsync(Of RegisterKeyModel)("RegisterKey", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -570,7 +569,6 @@ Public Class RegisterKeyProxy
     ''' </summary>
     Public Async Function UpdateRegisterKeyToSyncAsync(RecordInSync As Boolean, RegisterKeyModel As RegisterKeyModel) As Task(Of ServerReplyContext)
 
-        Dim updateReply = Await Me.UpdateRegisterKeyListToSyncAsync(RecordInSync, New List(Of RegisterKeyModel) From {RegisterKeyModel})
-        Return updateReply
+        Return Await Me.UpdateRegisterKeyListToSyncAsync(RecordInSync, New List(Of RegisterKeyModel) From {RegisterKeyModel})
     End Function
 End Class

@@ -399,8 +399,7 @@ Partial Public Class RelationshipTypeProxy
            IncludeArchive, Offset, Take)
         ' ConfigureAwait(False) means the code after this await does not resume on the
         ' caller's context.
-        Dim rc = Await GetModelListAsync(Of RelationshipTypeModel)("RelationshipType/GetRelationshipTypeModelList", argList).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of RelationshipTypeModel)("RelationshipType/GetRelationshipTypeModelList", argList).ConfigureAwait(False)
     End Function
 
     Public Async Function GetRelationshipTypeModelAsync(RelationshipType As Guid) As Task(Of ServerModelReplyContext(Of RelationshipTypeModel))

@@ -458,14 +458,12 @@ SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyC
 
   Public Async Function RemissionEvidenceLookupByGroupMemberIDAsync(GroupMemberID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKRemissionEvidenceModel))
     Dim tablePrefix As String = If(UseMasterDatabase, "tblRemissionEvidenceMaster", "tblRemissionEvidence")
-    Dim getRemissionEvidenceLKListReply As ServerLKModelListReplyContext(Of LKRemissionEvidenceModel) = Await RemissionEvidenceLookupAsync($"{tablePrefix}.GroupMemberID = '{GroupMemberID}'")
-    Return getRemissionEvidenceLKListReply
+    Return Await RemissionEvidenceLookupAsync($"{tablePrefix}.GroupMemberID = '{GroupMemberID}'")
   End Function
 
   Public Async Function RemissionEvidenceLookupByHireIDAsync(HireID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKRemissionEvidenceModel))
     Dim tablePrefix As String = If(UseMasterDatabase, "tblRemissionEvidenceMaster", "tblRemissionEvidence")
-    Dim getRemissionEvidenceLKListReply As ServerLKModelListReplyContext(Of LKRemissionEvidenceModel) = Await RemissionEvidenceLookupAsync($"{tablePrefix}.HireID = '{HireID}'")
-    Return getRemissionEvidenceLKListReply
+    Return Await RemissionEvidenceLookupAsync($"{tablePrefix}.HireID = '{HireID}'")
   End Function
 
   ''' <summary>
@@ -473,14 +471,12 @@ SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyC
   ''' </summary>
   Public Async Function RemissionEvidenceLookupByServiceTypeCategoryAsync(ServiceTypeCategory As Byte) As Task(Of ServerLKModelListReplyContext(Of LKRemissionEvidenceModel))
     Dim tablePrefix As String = If(UseMasterDatabase, "tblRemissionEvidenceMaster", "tblRemissionEvidence")
-    Dim getRemissionEvidenceLKListReply As ServerLKModelListReplyContext(Of LKRemissionEvidenceModel) = Await RemissionEvidenceLookupAsync($"{tablePrefix}.ServiceTypeCategory = {ServiceTypeCategory}")
-    Return getRemissionEvidenceLKListReply
+    Return Await RemissionEvidenceLookupAsync($"{tablePrefix}.ServiceTypeCategory = {ServiceTypeCategory}")
   End Function
 
   Public Async Function RemissionEvidenceLookupByTuitionApplicantAsync(TuitionApplicant As Guid) As Task(Of ServerLKModelListReplyContext(Of LKRemissionEvidenceModel))
     Dim tablePrefix As String = If(UseMasterDatabase, "tblRemissionEvidenceMaster", "tblRemissionEvidence")
-    Dim getRemissionEvidenceLKListReply As ServerLKModelListReplyContext(Of LKRemissionEvidenceModel) = Await RemissionEvidenceLookupAsync($"{tablePrefix}.TuitionApplicant = '{TuitionApplicant}'")
-    Return getRemissionEvidenceLKListReply
+    Return Await RemissionEvidenceLookupAsync($"{tablePrefix}.TuitionApplicant = '{TuitionApplicant}'")
   End Function
 
   ''' <summary>
@@ -489,38 +485,32 @@ SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyC
   ''' </summary>
   Public Async Function GetRemissionEvidenceModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of RemissionEvidenceModel))
     Dim parameters As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-    Dim getRemissionEvidenceModelListReply As ServerModelListReplyContext(Of RemissionEvidenceModel) = Await Me.GetModelListAsync(Of RemissionEvidenceModel)("RemissionEvidence/GetRemissionEvidenceModelList", parameters).ConfigureAwait(False)
-    Return getRemissionEvidenceModelListReply
+    Return Await Me.GetModelListAsync(Of RemissionEvidenceModel)("RemissionEvidence/GetRemissionEvidenceModelList", parameters).ConfigureAwait(False)
   End Function
 
   Public Async Function GetRemissionEvidenceModelAsync(RemissionEvidence As Guid) As Task(Of ServerModelReplyContext(Of RemissionEvidenceModel))
     Dim parameters As String = $"RemissionEvidence={RemissionEvidence}"
-    Dim getRemissionEvidenceModelReply As ServerModelReplyContext(Of RemissionEvidenceModel) = Await Me.GetModelAsync(Of RemissionEvidenceModel)("RemissionEvidence", parameters).ConfigureAwait(False)
-    Return getRemissionEvidenceModelReply
+    Return Await Me.GetModelAsync(Of RemissionEvidenceModel)("RemissionEvidence", parameters).ConfigureAwait(False)
   End Function
 
   Public Async Function GetRemissionEvidenceModelListByGroupMemberIDAsync(GroupMemberID As Guid) As Task(Of ServerModelListReplyContext(Of RemissionEvidenceModel))
     Dim parameters As String = $"GroupMemberID={GroupMemberID}"
-    Dim getRemissionEvidenceModelListReply As ServerModelListReplyContext(Of RemissionEvidenceModel) = Await GetModelListAsync(Of RemissionEvidenceModel)("RemissionEvidence/GetRemissionEvidenceModelListByGroupMemberID", parameters).ConfigureAwait(False)
-    Return getRemissionEvidenceModelListReply
+    Return Await GetModelListAsync(Of RemissionEvidenceModel)("RemissionEvidence/GetRemissionEvidenceModelListByGroupMemberID", parameters).ConfigureAwait(False)
   End Function
 
   Public Async Function GetRemissionEvidenceModelListByHireIDAsync(HireID As Guid) As Task(Of ServerModelListReplyContext(Of RemissionEvidenceModel))
     Dim parameters As String = $"HireID={HireID}"
-    Dim getRemissionEvidenceModelListReply As ServerModelListReplyContext(Of RemissionEvidenceModel) = Await GetModelListAsync(Of RemissionEvidenceModel)("RemissionEvidence/GetRemissionEvidenceModelListByHireID", parameters).ConfigureAwait(False)
-    Return getRemissionEvidenceModelListReply
+    Return Await GetModelListAsync(Of RemissionEvidenceModel)("RemissionEvidence/GetRemissionEvidenceModelListByHireID", parameters).ConfigureAwait(False)
   End Function
 
   Public Async Function GetRemissionEvidenceModelListByServiceTypeCategoryAsync(ServiceTypeCategory As Byte) As Task(Of ServerModelListReplyContext(Of RemissionEvidenceModel))
     Dim parameters As String = $"ServiceTypeCategory={ServiceTypeCategory}"
-    Dim getRemissionEvidenceModelListReply As ServerModelListReplyContext(Of RemissionEvidenceModel) = Await GetModelListAsync(Of RemissionEvidenceModel)("RemissionEvidence/GetRemissionEvidenceModelListByServiceTypeCategory", parameters).ConfigureAwait(False)
-    Return getRemissionEvidenceModelListReply
+    Return Await GetModelListAsync(Of RemissionEvidenceModel)("RemissionEvidence/GetRemissionEvidenceModelListByServiceTypeCategory", parameters).ConfigureAwait(False)
   End Function
 
   Public Async Function GetRemissionEvidenceModelListByTuitionApplicantAsync(TuitionApplicant As Guid) As Task(Of ServerModelListReplyContext(Of RemissionEvidenceModel))
     Dim parameters As String = $"TuitionApplicant={TuitionApplicant}"
-    Dim getRemissionEvidenceModelListReply As ServerModelListReplyContext(Of RemissionEvidenceModel) = Await GetModelListAsync(Of RemissionEvidenceModel)("RemissionEvidence/GetRemissionEvidenceModelListByTuitionApplicant", parameters).ConfigureAwait(False)
-    Return getRemissionEvidenceModelListReply
+    Return Await GetModelListAsync(Of RemissionEvidenceModel)("RemissionEvidence/GetRemissionEvidenceModelListByTuitionApplicant", parameters).ConfigureAwait(False)
   End Function
 
   ''' <summary>

@@ -339,8 +339,7 @@ Public Class ReportCommentProxy
 
 	Public Async Function ReportCommentLookupByReportCommentCategoryAsync(ReportCommentCategory As Guid) As Task(Of ServerLKModelListReplyContext(Of LKReportCommentModel))
 		Dim TableName As String = If(Me.UseMasterDatabase, "tblReportCommentMaster", "tblReportComment")
-		Dim ListReply = Await Me.ReportCommentLookupAsync(String.Format("{0}.ReportCommentCategory = '{1}'", TableName, ReportCommentCategory))
-		Return ListReply
+		Return Await Me.ReportCommentLookupAsync(String.Format("{0}.ReportCommentCategory = '{1}'", TableName, ReportCommentCategory))
 	End Function
 
 	''' <summary>
@@ -388,8 +387,7 @@ Public Class ReportCommentProxy
 	End Function
 
 	Public Async Function GetReportCommentToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of ReportCommentModel))
-		Dim Reply As ServerLKModelListReplyContext(Of ReportCommentModel) = Await GetToSyncAsync(Of ReportCommentModel)("ReportComment", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-		Return Reply
+		Return Await GetToSyncAsync(Of ReportCommentModel)("ReportComment", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
 	End Function
 
 End Class

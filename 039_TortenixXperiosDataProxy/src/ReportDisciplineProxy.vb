@@ -531,8 +531,7 @@ Public Class ReportDisciplineProxy
     Public Async Function GetReportDisciplineModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of ReportDisciplineModel))
 
         Dim p = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim rc = Await GetModelListAsync(Of ReportDisciplineModel)("ReportDiscipline/GetReportDisciplineModelList", p).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of ReportDisciplineModel)("ReportDiscipline/GetReportDisciplineModelList", p).ConfigureAwait(False)
 
     End Function
 
@@ -542,8 +541,7 @@ Public Class ReportDisciplineProxy
 
         Dim p = $"ReportDiscipline={ReportDiscipline}&ReportDisciplineDependantsMask={ReportDisciplineDependantsMask}"
 
-        Dim rc = Await GetModelAsync(Of ReportDisciplineModel)("ReportDiscipline", p).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelAsync(Of ReportDisciplineModel)("ReportDiscipline", p).ConfigureAwait(False)
 
     End Function
 
@@ -612,8 +610,7 @@ Public Class ReportDisciplineProxy
 
     Public Async Function GetReportDisciplineToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of ReportDisciplineModel))
 
-        Dim rc = Await GetToSyncAsync(Of ReportDisciplineModel)("ReportDiscipline", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return rc
+        Return Await GetToSyncAsync(Of ReportDisciplineModel)("ReportDiscipline", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
 
     End Function
 
@@ -623,8 +620,7 @@ Public Class ReportDisciplineProxy
     ''' </summary>
     Public Async Function UpdateReportDisciplineToSyncAsync(RecordInSync As Boolean, ReportDisciplineModel As ReportDisciplineModel) As Task(Of ServerReplyContext)
 
-        Dim rc = Await UpdateReportDisciplineListToSyncAsync(RecordInSync, New List(Of ReportDisciplineModel) From {ReportDisciplineModel})
-        Return rc
+        Return Await UpdateReportDisciplineListToSyncAsync(RecordInSync, New List(Of ReportDisciplineModel) From {ReportDisciplineModel})
 
     End Function
 

@@ -139,16 +139,14 @@ Partial Public Class ReportDisciplineTechniqueProxy
 
         ' Returns the bare select with no where or order by. ReportDisciplineTechniqueLookupAsync
         ' appends both.
-        Dim sql As String = "Select * from " & TableName & ""
-        Return sql
+        Return "Select * from " & TableName & ""
     End Function
 
 
     Public Async Function SelectTechniquesLevelsByReportDisciplineAsync(ReportDiscipline As Guid) As Task(Of ServerModelListReplyContext(Of ReportDisciplineTechnique_SelectTechniquesLevelsByReportDisciplineModel))
 
         Dim Params As String = $"ReportDiscipline={ReportDiscipline}"
-        Dim RC = Await GetModelListAsync(Of ReportDisciplineTechnique_SelectTechniquesLevelsByReportDisciplineModel)("ReportDisciplineTechnique/SelectTechniquesLevelsByReportDiscipline", Params).ConfigureAwait(False)
-        Return RC
+        Return Await GetModelListAsync(Of ReportDisciplineTechnique_SelectTechniquesLevelsByReportDisciplineModel)("ReportDisciplineTechnique/SelectTechniquesLevelsByReportDiscipline", Params).ConfigureAwait(False)
 
     End Function
     Public Async Function [GetReportDisciplineTechniqueToSyncAsync](LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of ReportDisciplineTechniqueModel))

@@ -117,8 +117,7 @@ Public Class ReportPeriodProxy
     Public Async Function RejectReportsAsync(TeacherID As Guid, ReportPeriod As Guid) As Task(Of ServerModelListReplyContext(Of ReportPeriod_RejectReportsModel))
         ' GUIDs format as hex digits and hyphens only, so the query string needs no escaping.
         Dim strParam As String = $"TeacherID={TeacherID}&ReportPeriod={ReportPeriod}"
-        Dim sroReply As ServerModelListReplyContext(Of ReportPeriod_RejectReportsModel) = Await Me.GetModelListAsync(Of ReportPeriod_RejectReportsModel)("ReportPeriod/RejectReports", strParam).ConfigureAwait(False)
-        Return sroReply
+        Return Await Me.GetModelListAsync(Of ReportPeriod_RejectReportsModel)("ReportPeriod/RejectReports", strParam).ConfigureAwait(False)
     End Function
 
 #End Region
@@ -150,14 +149,12 @@ Public Class ReportPeriodProxy
 
     '' Interact with the API Service Layer
     Public Async Function GetReportPeriodToSyncAsync(LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of ReportPeriodModel))
-        Dim sroReply As ServerLKModelListReplyContext(Of ReportPeriodModel) = Await Me.GetToSyncAsync(Of ReportPeriodModel)("ReportPeriod", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return sroReply
+        Return Await Me.GetToSyncAsync(Of ReportPeriodModel)("ReportPeriod", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateReportPeriodToSyncAsync(RecordInSync As Boolean, ReportPeriodModel As ReportPeriodModel) As Task(Of ServerReplyContext)
         ' Wraps the single model in a list, so the same transaction and error rules apply.
-        Dim sroReply As ServerReplyContext = Await UpdateReportPeriodListToSyncAsync(RecordInSync, New List(Of ReportPeriodModel) From {ReportPeriodModel})
-        Return sroReply
+        Return Await UpdateReportPeriodListToSyncAsync(RecordInSync, New List(Of ReportPeriodModel) From {ReportPeriodModel})
     End Function
 
     ''' <summary>
@@ -494,8 +491,7 @@ Public Class ReportPeriodProxy
     Public Async Function ReportPeriodLookupByServiceTypeAsync(ServiceType As Guid) As Task(Of ServerLKModelListReplyContext(Of LKReportPeriodModel))
         Dim tblName As String = If(UseMasterDatabase, "tblReportPeriodMaster", "tblReportPeriod")
         ' The same lookup filtered on ServiceType. Soft-deleted periods are excluded here too.
-        Dim modelList As ServerLKModelListReplyContext(Of LKReportPeriodModel) = Await ReportPeriodLookupAsync(String.Format("{0}.ServiceType = '{1}'", tblName, ServiceType))
-        Return modelList
+        Return Await ReportPeriodLookupAsync(String.Format("{0}.ServiceType = '{1}'", tblName, ServiceType))
     End Function
 
 #End Region
@@ -508,8 +504,7 @@ Public Class ReportPeriodProxy
     Public Async Function SelectTuitionAppraiseesByLineManagerAsync(LineManagerID As Guid, ReportPeriod As Guid) As Task(Of ServerModelListReplyContext(Of ReportPeriod_SelectTuitionAppraiseesByLineManagerModel))
         ' Both ids go into the query string in the default GUID form.
         Dim strParam As String = $"LineManagerID={LineManagerID}&ReportPeriod={ReportPeriod}"
-        Dim sroReply As ServerModelListReplyContext(Of ReportPeriod_SelectTuitionAppraiseesByLineManagerModel) = Await Me.GetModelListAsync(Of ReportPeriod_SelectTuitionAppraiseesByLineManagerModel)("ReportPeriod/SelectTuitionAppraiseesByLineManager", strParam).ConfigureAwait(False)
-        Return sroReply
+        Return Await Me.GetModelListAsync(Of ReportPeriod_SelectTuitionAppraiseesByLineManagerModel)("ReportPeriod/SelectTuitionAppraiseesByLineManager", strParam).ConfigureAwait(False)
     End Function
 
 #End Region
@@ -521,8 +516,7 @@ Public Class ReportPeriodProxy
     ' Interact with the API Service Layer
     Public Async Function SelectTuitionAppraiseesAsync(TeacherID As Guid, ReportPeriod As Guid) As Task(Of ServerModelListReplyContext(Of ReportPeriod_SelectTuitionAppraiseesModel))
         Dim strParam As String = $"TeacherID={TeacherID}&ReportPeriod={ReportPeriod}"
-        Dim sroReply As ServerModelListReplyContext(Of ReportPeriod_SelectTuitionAppraiseesModel) = Await Me.GetModelListAsync(Of ReportPeriod_SelectTuitionAppraiseesModel)("ReportPeriod/SelectTuitionAppraisees", strParam).ConfigureAwait(False)
-        Return sroReply
+        Return Await Me.GetModelListAsync(Of ReportPeriod_SelectTuitionAppraiseesModel)("ReportPeriod/SelectTuitionAppraisees", strParam).ConfigureAwait(False)
     End Function
 
     '' Interact with the API Service Layer
@@ -530,22 +524,19 @@ Public Class ReportPeriodProxy
         ' Offset and Take page through the list, with up to 10000 rows by default. IncludeArchive
         ' is sent as True or False.
         Dim strParam As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim sroReply As ServerModelListReplyContext(Of ReportPeriodModel) = Await Me.GetModelListAsync(Of ReportPeriodModel)("ReportPeriod/GetReportPeriodModelList", strParam).ConfigureAwait(False)
-        Return sroReply
+        Return Await Me.GetModelListAsync(Of ReportPeriodModel)("ReportPeriod/GetReportPeriodModelList", strParam).ConfigureAwait(False)
     End Function
 
     '' Interact with the API Service Layer
     Public Async Function GetReportPeriodModelAsync(ReportPeriod As Guid) As Task(Of ServerModelReplyContext(Of ReportPeriodModel))
         Dim strParam As String = $"ReportPeriod={ReportPeriod}"
-        Dim sroReply As ServerModelReplyContext(Of ReportPeriodModel) = Await Me.GetModelAsync(Of ReportPeriodModel)("ReportPeriod", strParam).ConfigureAwait(False)
-        Return sroReply
+        Return Await Me.GetModelAsync(Of ReportPeriodModel)("ReportPeriod", strParam).ConfigureAwait(False)
     End Function
 
     '' Interact with the API Service Layer
     Public Async Function GetReportPeriodModelListByServiceTypeAsync(ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of ReportPeriodModel))
         Dim strParam As String = $"ServiceType={ServiceType}"
-        Dim sroReply As ServerModelListReplyContext(Of ReportPeriodModel) = Await Me.GetModelListAsync(Of ReportPeriodModel)("ReportPeriod/GetReportPeriodModelListByServiceType", strParam).ConfigureAwait(False)
-        Return sroReply
+        Return Await Me.GetModelListAsync(Of ReportPeriodModel)("ReportPeriod/GetReportPeriodModelListByServiceType", strParam).ConfigureAwait(False)
     End Function
 
     '' Interact with the API Service Layer

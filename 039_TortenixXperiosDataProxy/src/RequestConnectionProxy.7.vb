@@ -15,8 +15,7 @@ Partial Public Class RequestConnectionProxy
         Dim TableName As String = If(UseMasterDatabase, "tblRequestConnectionMaster", "tblRequestConnection")
         ' A Guid is written in its default format: lowercase hex digits in hyphenated groups, such
         ' as tblRequestConnection.HireRemission = '3f2504e0-4f89-11d3-9a0c-0305e82c3301'.
-        Dim ServerReply = Await RequestConnectionLookupAsync($"{TableName}.HireRemission = '{HireRemission}'")
-        Return ServerReply
+        Return Await RequestConnectionLookupAsync($"{TableName}.HireRemission = '{HireRemission}'")
     End Function
     ''' <summary>
     ''' The four lookups below follow the same pattern as the hire remission lookup, each filtering
@@ -24,23 +23,19 @@ Partial Public Class RequestConnectionProxy
     ''' </summary>
     Public Async Function RequestConnectionLookupByResourceGroupAsync(ByVal ResourceGroup As Guid) As Task(Of ServerLKModelListReplyContext(Of LKRequestConnectionModel))
         Dim TableName As String = If(UseMasterDatabase, "tblRequestConnectionMaster", "tblRequestConnection")
-        Dim ServerReply = Await RequestConnectionLookupAsync($"{TableName}.ResourceGroup = '{ResourceGroup}'")
-        Return ServerReply
+        Return Await RequestConnectionLookupAsync($"{TableName}.ResourceGroup = '{ResourceGroup}'")
     End Function
     Public Async Function RequestConnectionLookupByResourceTypeAsync(ByVal ResourceType As Guid) As Task(Of ServerLKModelListReplyContext(Of LKRequestConnectionModel))
         Dim TableName As String = If(UseMasterDatabase, "tblRequestConnectionMaster", "tblRequestConnection")
-        Dim ServerReply = Await RequestConnectionLookupAsync($"{TableName}.ResourceType = '{ResourceType}'")
-        Return ServerReply
+        Return Await RequestConnectionLookupAsync($"{TableName}.ResourceType = '{ResourceType}'")
     End Function
     Public Async Function RequestConnectionLookupBySchoolIDAsync(ByVal SchoolID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKRequestConnectionModel))
         Dim TableName As String = If(UseMasterDatabase, "tblRequestConnectionMaster", "tblRequestConnection")
-        Dim ServerReply = Await RequestConnectionLookupAsync($"{TableName}.SchoolID = '{SchoolID}'")
-        Return ServerReply
+        Return Await RequestConnectionLookupAsync($"{TableName}.SchoolID = '{SchoolID}'")
     End Function
     Public Async Function RequestConnectionLookupByTeacherIDAsync(ByVal TeacherID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKRequestConnectionModel))
         Dim TableName As String = If(UseMasterDatabase, "tblRequestConnectionMaster", "tblRequestConnection")
-        Dim ServerReply = Await RequestConnectionLookupAsync($"{TableName}.TeacherID = '{TeacherID}'")
-        Return ServerReply
+        Return Await RequestConnectionLookupAsync($"{TableName}.TeacherID = '{TeacherID}'")
     End Function
 
     ''' <summary> Kicks off the connection request processing on the server. </summary>

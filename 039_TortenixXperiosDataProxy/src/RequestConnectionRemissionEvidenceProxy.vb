@@ -115,8 +115,7 @@ Public Class RequestConnectionRemissionEvidenceProxy
 
 
     Public Async Function UpdateRequestConnectionRemissionEvidenceToSyncAsync(RecordInSync As Boolean, RequestConnectionRemissionEvidenceModel As Models.RequestConnectionRemissionEvidenceModel) As Task(Of ServerReplyContext)
-        Dim retVal = Await UpdateRequestConnectionRemissionEvidenceListToSyncAsync(RecordInSync, New List(Of Models.RequestConnectionRemissionEvidenceModel) From {RequestConnectionRemissionEvidenceModel})
-        Return retVal
+        Return Await UpdateRequestConnectionRemissionEvidenceListToSyncAsync(RecordInSync, New List(Of Models.RequestConnectionRemissionEvidenceModel) From {RequestConnectionRemissionEvidenceModel})
     End Function
 
     Public Async Function UpdateRequestConnectionRemissionEvidenceListToSyncAsync(RecordInSync As Boolean, RequestConnectionRemissionEvidenceModels As List(Of Models.RequestConnectionRemissionEvidenceModel)) As Task(Of ServerReplyContext)
@@ -395,8 +394,7 @@ Public Class RequestConnectionRemissionEvidenceProxy
     Public Async Function RequestConnectionRemissionEvidenceLookupByRequestConnectionIDAsync(RequestConnectionID As System.Guid) As Task(Of ServerLKModelListReplyContext(Of LKRequestConnectionRemissionEvidenceModel))
         Dim Table As String = If(UseMasterDatabase, "tblRequestConnectionRemissionEvidenceMaster", "tblRequestConnectionRemissionEvidence")
         ' Returns every undeleted local row for the given request connection.
-        Dim retObj = Await RequestConnectionRemissionEvidenceLookupAsync(String.Format("{0}.RequestConnectionID = '{1}'", Table, RequestConnectionID))
-        Return retObj
+        Return Await RequestConnectionRemissionEvidenceLookupAsync(String.Format("{0}.RequestConnectionID = '{1}'", Table, RequestConnectionID))
     End Function
 
     Public Async Function GetRequestConnectionRemissionEvidenceModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of Models.RequestConnectionRemissionEvidenceModel))
@@ -405,8 +403,7 @@ Public Class RequestConnectionRemissionEvidenceProxy
         ' Offset and Take page the server list. Without arguments, the first 10000 records are
         ' requested.
         Dim paramString As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim retObj As ServerModelListReplyContext(Of Models.RequestConnectionRemissionEvidenceModel) = Await GetModelListAsync(Of Models.RequestConnectionRemissionEvidenceModel)(UrlExtension, paramString).ConfigureAwait(False)
-        Return retObj
+        Return Await GetModelListAsync(Of Models.RequestConnectionRemissionEvidenceModel)(UrlExtension, paramString).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -416,8 +413,7 @@ Public Class RequestConnectionRemissionEvidenceProxy
 
         Const UrlExtension As String = "RequestConnectionRemissionEvidence"
         Dim paramString As String = String.Format("RequestConnectionRemissionEvidence={0}", RequestConnectionRemissionEvidence)
-        Dim retObj As ServerModelReplyContext(Of Models.RequestConnectionRemissionEvidenceModel) = Await GetModelAsync(Of Models.RequestConnectionRemissionEvidenceModel)(UrlExtension, paramString).ConfigureAwait(False)
-        Return retObj
+        Return Await GetModelAsync(Of Models.RequestConnectionRemissionEvidenceModel)(UrlExtension, paramString).ConfigureAwait(False)
     End Function
 
     Public Async Function GetRequestConnectionRemissionEvidenceModelListByRequestConnectionIDAsync(RequestConnectionID As System.Guid) As Task(Of ServerModelListReplyContext(Of Models.RequestConnectionRemissionEvidenceModel))
@@ -425,8 +421,7 @@ Public Class RequestConnectionRemissionEvidenceProxy
         ' Fetches every remote record for one request connection.
         Const UrlExtension As String = "RequestConnectionRemissionEvidence/GetRequestConnectionRemissionEvidenceModelListByRequestConnectionID"
         Dim paramString As String = String.Format("RequestConnectionID={0}", RequestConnectionID)
-        Dim retObj As ServerModelListReplyContext(Of Models.RequestConnectionRemissionEvidenceModel) = Await GetModelListAsync(Of Models.RequestConnectionRemissionEvidenceModel)(UrlExtension, paramString).ConfigureAwait(False)
-        Return retObj
+        Return Await GetModelListAsync(Of Models.RequestConnectionRemissionEvidenceModel)(UrlExtension, paramString).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateRequestConnectionRemissionEvidenceModelAsync(RequestConnectionRemissionEvidenceModel As Models.RequestConnectionRemissionEvidenceModel) As Task(Of ServerReplyContext)
@@ -462,8 +457,7 @@ Public Class RequestConnectionRemissionEvidenceProxy
     Public Async Function GetRequestConnectionRemissionEvidenceToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of Models.RequestConnectionRemissionEvidenceModel))
         ' Fetches records changed on the server since LastSyncDateTime, paged by Offset and Take
         ' and scoped by customer, owner and split mode.
-        Dim retObj = Await GetToSyncAsync(Of Models.RequestConnectionRemissionEvidenceModel)("RequestConnectionRemissionEvidence", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return retObj
+        Return Await GetToSyncAsync(Of Models.RequestConnectionRemissionEvidenceModel)("RequestConnectionRemissionEvidence", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
 End Class

@@ -481,45 +481,38 @@ Public Class ResourceGroupProxy
   ''' </summary>
   Public Async Function GetResourceGroupModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of ResourceGroupModel))
     Dim predicateBuilder As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-    Dim sr As ServerModelListReplyContext(Of ResourceGroupModel) = Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelList", predicateBuilder).ConfigureAwait(False)
-    Return sr
+    Return Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelList", predicateBuilder).ConfigureAwait(False)
   End Function
   ''' <summary>
   ''' The Guid goes into the query string in its default hyphenated form.
   ''' </summary>
   Public Async Function GetResourceGroupModelAsync(ResourceGroup As Guid, ResourceGroupDependantsMask As Integer) As Task(Of ServerModelReplyContext(Of ResourceGroupModel))
     Dim predicateBuilder As String = $"ResourceGroup={ResourceGroup}&ResourceGroupDependantsMask={ResourceGroupDependantsMask}"
-    Dim sr As ServerModelReplyContext(Of ResourceGroupModel) = Await Me.GetModelAsync(Of ResourceGroupModel)("ResourceGroup", predicateBuilder).ConfigureAwait(False)
-    Return sr
+    Return Await Me.GetModelAsync(Of ResourceGroupModel)("ResourceGroup", predicateBuilder).ConfigureAwait(False)
   End Function
   Public Async Function GetResourceGroupModelListByActivityRateAsync(ActivityRate As Guid, ResourceGroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ResourceGroupModel))
     Dim predicateBuilder As String = $"ActivityRate={ActivityRate}&ResourceGroupDependantsMask={ResourceGroupDependantsMask}"
-    Dim sr As ServerModelListReplyContext(Of ResourceGroupModel) = Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelListByActivityRate", predicateBuilder).ConfigureAwait(False)
-    Return sr
+    Return Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelListByActivityRate", predicateBuilder).ConfigureAwait(False)
   End Function
 
   Public Async Function GetResourceGroupModelListByResourceCategoryAsync(ResourceCategory As Guid, ResourceGroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ResourceGroupModel))
     Dim predicateBuilder As String = $"ResourceCategory={ResourceCategory}&ResourceGroupDependantsMask={ResourceGroupDependantsMask}"
-    Dim sr As ServerModelListReplyContext(Of ResourceGroupModel) = Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelListByResourceCategory", predicateBuilder).ConfigureAwait(False)
-    Return sr
+    Return Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelListByResourceCategory", predicateBuilder).ConfigureAwait(False)
   End Function
 
   Public Async Function GetResourceGroupModelListByLedgerCodeAsync(LedgerCode As Guid, ResourceGroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ResourceGroupModel))
     Dim predicateBuilder As String = $"LedgerCode={LedgerCode}&ResourceGroupDependantsMask={ResourceGroupDependantsMask}"
-    Dim sr As ServerModelListReplyContext(Of ResourceGroupModel) = Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelListByLedgerCode", predicateBuilder).ConfigureAwait(False)
-    Return sr
+    Return Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelListByLedgerCode", predicateBuilder).ConfigureAwait(False)
   End Function
 
   Public Async Function GetResourceGroupModelListByAdditionalInformationFormAsync(AdditionalInformationForm As Guid, ResourceGroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ResourceGroupModel))
     Dim predicateBuilder As String = $"AdditionalInformationForm={AdditionalInformationForm}&ResourceGroupDependantsMask={ResourceGroupDependantsMask}"
-    Dim sr As ServerModelListReplyContext(Of ResourceGroupModel) = Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelListByAdditionalInformationForm", predicateBuilder).ConfigureAwait(False)
-    Return sr
+    Return Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelListByAdditionalInformationForm", predicateBuilder).ConfigureAwait(False)
   End Function
 
   Public Async Function GetResourceGroupModelListByVATCodeAsync(VATCode As Guid, ResourceGroupDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ResourceGroupModel))
     Dim predicateBuilder As String = $"VATCode={VATCode}&ResourceGroupDependantsMask={ResourceGroupDependantsMask}"
-    Dim sr As ServerModelListReplyContext(Of ResourceGroupModel) = Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelListByVATCode", predicateBuilder).ConfigureAwait(False)
-    Return sr
+    Return Await Me.GetModelListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupModelListByVATCode", predicateBuilder).ConfigureAwait(False)
   End Function
 
 #End Region

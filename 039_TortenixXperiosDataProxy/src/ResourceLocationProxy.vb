@@ -422,8 +422,7 @@ Public Class ResourceLocationProxy : Inherits TortenixBaseProxy
 #End Region
 #Region "Paged To Sync Models"
     Public Async Function GetResourceLocationToSyncAsync(ByVal LastSyncDateTime As DateTime, ByVal Offset As Integer, ByVal Take As Integer, ByVal CustomerID As Guid, ByVal Owner As Guid, ByVal SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of ResourceLocationModel))
-        Dim RC As ServerLKModelListReplyContext(Of ResourceLocationModel) = Await GetToSyncAsync(Of ResourceLocationModel)("ResourceLocation", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return RC
+        Return Await GetToSyncAsync(Of ResourceLocationModel)("ResourceLocation", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 #End Region
 #Region "Sync a single Record"

@@ -455,8 +455,7 @@ Public Class ResourceTypeProxy
         If UseMasterDatabase Then tableName &= "Master"
 
         ' Returns every non-deleted type in the group, in the same sort order as the full lookup.
-        Dim lkReply = Await Me.ResourceTypeLookupAsync(String.Format("{0}.ResourceGroup = '{1}'", tableName, ResourceGroup))
-        Return lkReply
+        Return Await Me.ResourceTypeLookupAsync(String.Format("{0}.ResourceGroup = '{1}'", tableName, ResourceGroup))
     End Function
 
 #End Region

@@ -130,15 +130,13 @@ Public Class SLAProxy
 
     Public Async Function CreateHistoryBySLAAsync(ByVal SLA As Guid) As Task(Of ServerModelListReplyContext(Of SLA_CreateHistoryBySLAModel))
         Dim Predicate As String = $"SLA={SLA}"
-        Dim rc = Await GetModelListAsync(Of SLA_CreateHistoryBySLAModel)("SLA/CreateHistoryBySLA", Predicate).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of SLA_CreateHistoryBySLAModel)("SLA/CreateHistoryBySLA", Predicate).ConfigureAwait(False)
     End Function
 
     Public Async Function GetSLAModelListByAcademicYearAsync(ByVal AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of SLAModel))
 
         Dim Predicate As String = $"AcademicYear={AcademicYear}"
-        Dim rc = Await GetModelListAsync(Of SLAModel)("SLA/GetSLAModelListByAcademicYear", Predicate).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of SLAModel)("SLA/GetSLAModelListByAcademicYear", Predicate).ConfigureAwait(False)
 
     End Function
 
@@ -146,8 +144,7 @@ Public Class SLAProxy
     Public Async Function GetSLAModelListByContactIDAsync(ByVal ContactID As Guid) As Task(Of ServerModelListReplyContext(Of SLAModel))
 
         Dim Predicate As String = $"ContactID={ContactID}"
-        Dim rc = Await GetModelListAsync(Of SLAModel)("SLA/GetSLAModelListByContactID", Predicate).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of SLAModel)("SLA/GetSLAModelListByContactID", Predicate).ConfigureAwait(False)
 
     End Function
 
@@ -155,8 +152,7 @@ Public Class SLAProxy
     Public Async Function GetSLAModelListBySignedByAsync(ByVal SignedBy As Guid) As Task(Of ServerModelListReplyContext(Of SLAModel))
 
         Dim Predicate As String = $"SignedBy={SignedBy}"
-        Dim rc = Await GetModelListAsync(Of SLAModel)("SLA/GetSLAModelListBySignedBy", Predicate).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of SLAModel)("SLA/GetSLAModelListBySignedBy", Predicate).ConfigureAwait(False)
 
     End Function
 
@@ -387,8 +383,7 @@ Public Class SLAProxy
     Public Async Function SelectLatestReleaseBySchoolAsync(ByVal SchoolID As Guid, ByVal AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of SLA_SelectLatestReleaseBySchoolModel))
         ' Several predicate values are joined with & in query-string style, name=value.
         Dim Predicate As String = $"SchoolID={SchoolID}&AcademicYear={AcademicYear}"
-        Dim rc = Await GetModelListAsync(Of SLA_SelectLatestReleaseBySchoolModel)("SLA/SelectLatestReleaseBySchool", Predicate).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of SLA_SelectLatestReleaseBySchoolModel)("SLA/SelectLatestReleaseBySchool", Predicate).ConfigureAwait(False)
     End Function
 
 
@@ -514,8 +509,7 @@ Public Class SLAProxy
     Public Async Function SLALookupByAcademicYearAsync(AcademicYear As Guid) As Task(Of ServerLKModelListReplyContext(Of LKSLAModel))
         Dim TableName As String = If(UseMasterDatabase, "tblSLAMaster", "tblSLA")
 
-        Dim rc = Await SLALookupAsync(String.Format("{0}.AcademicYear = '{1}'", TableName, AcademicYear))
-        Return rc
+        Return Await SLALookupAsync(String.Format("{0}.AcademicYear = '{1}'", TableName, AcademicYear))
 
     End Function
 
@@ -525,8 +519,7 @@ Public Class SLAProxy
 
         ' The column is qualified with the table name because tblContact, joined in LookupSQL,
         ' also has a ContactID column, so a bare name would be ambiguous.
-        Dim rc = Await SLALookupAsync(String.Format("{0}.ContactID = '{1}'", TableName, ContactID))
-        Return rc
+        Return Await SLALookupAsync(String.Format("{0}.ContactID = '{1}'", TableName, ContactID))
 
     End Function
 
@@ -534,8 +527,7 @@ Public Class SLAProxy
     Public Async Function SLALookupBySignedByAsync(SignedBy As Guid) As Task(Of ServerLKModelListReplyContext(Of LKSLAModel))
         Dim TableName As String = If(UseMasterDatabase, "tblSLAMaster", "tblSLA")
 
-        Dim rc = Await SLALookupAsync(String.Format("{0}.SignedBy = '{1}'", TableName, SignedBy))
-        Return rc
+        Return Await SLALookupAsync(String.Format("{0}.SignedBy = '{1}'", TableName, SignedBy))
 
     End Function
 
@@ -573,22 +565,19 @@ Public Class SLAProxy
 
     Public Async Function SelectSLAHistoryBySchoolAsync(ByVal SchoolID As Guid, ByVal Status As String) As Task(Of ServerModelListReplyContext(Of SLA_SelectSLAHistoryBySchoolModel))
         Dim Predicate As String = $"SchoolID={SchoolID}&Status={Uri.EscapeDataString(If(Status, String.Empty))}"
-        Dim rc = Await GetModelListAsync(Of SLA_SelectSLAHistoryBySchoolModel)("SLA/SelectSLAHistoryBySchool", Predicate).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of SLA_SelectSLAHistoryBySchoolModel)("SLA/SelectSLAHistoryBySchool", Predicate).ConfigureAwait(False)
     End Function
 
 
     Public Async Function SelectSLASignOffsBySchoolAsync(ByVal SchoolID As Guid) As Task(Of ServerModelListReplyContext(Of SLA_SelectSLASignOffsBySchoolModel))
         Dim Predicate As String = $"SchoolID={SchoolID}"
-        Dim rc = Await GetModelListAsync(Of SLA_SelectSLASignOffsBySchoolModel)("SLA/SelectSLASignOffsBySchool", Predicate).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of SLA_SelectSLASignOffsBySchoolModel)("SLA/SelectSLASignOffsBySchool", Predicate).ConfigureAwait(False)
     End Function
 
 
     Public Async Function SelectUnsignedByContactAsync(ByVal ContactID As Guid) As Task(Of ServerModelListReplyContext(Of SLA_SelectUnsignedByContactModel))
         Dim Predicate As String = $"ContactID={ContactID}"
-        Dim rc = Await GetModelListAsync(Of SLA_SelectUnsignedByContactModel)("SLA/SelectUnsignedByContact", Predicate).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of SLA_SelectUnsignedByContactModel)("SLA/SelectUnsignedByContact", Predicate).ConfigureAwait(False)
     End Function
 
 
@@ -599,16 +588,14 @@ Public Class SLAProxy
     Public Async Function GetSLAModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of SLAModel))
 
         Dim Predicate As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim rc = Await GetModelListAsync(Of SLAModel)("SLA/GetSLAModelList", Predicate).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of SLAModel)("SLA/GetSLAModelList", Predicate).ConfigureAwait(False)
 
     End Function
 
 
     Public Async Function GetSLAModelAsync(SLA As Guid) As Task(Of ServerModelReplyContext(Of SLAModel))
 
-        Dim rc = Await GetModelAsync(Of SLAModel)("SLA", $"SLA={SLA}").ConfigureAwait(False)
-        Return rc
+        Return Await GetModelAsync(Of SLAModel)("SLA", $"SLA={SLA}").ConfigureAwait(False)
 
     End Function
 

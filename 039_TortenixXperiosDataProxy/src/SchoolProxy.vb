@@ -188,8 +188,7 @@ Partial Public Class SchoolProxy
                                               IncludeArchive,
                                               Offset,
                                               Take)
-        Dim xReply = Await Me.GetModelListAsync(Of SchoolModel)("School/GetSchoolModelList", cQuery).ConfigureAwait(False)
-        Return xReply
+        Return Await Me.GetModelListAsync(Of SchoolModel)("School/GetSchoolModelList", cQuery).ConfigureAwait(False)
 
     End Function
 
@@ -198,8 +197,7 @@ Partial Public Class SchoolProxy
                                               SchoolID,
                                               SchoolDependantsMask,
                                               IncludeContact)
-        Dim xReply = Await Me.GetModelAsync(Of SchoolModel)("School", cQuery).ConfigureAwait(False)
-        Return xReply
+        Return Await Me.GetModelAsync(Of SchoolModel)("School", cQuery).ConfigureAwait(False)
     End Function
 
 #End Region

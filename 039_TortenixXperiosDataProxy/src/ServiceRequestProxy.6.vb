@@ -29,8 +29,7 @@ Partial Public Class ServiceRequestProxy
         ' A Guid in its default form holds only hex digits and hyphens, so these values go into
         ' the query string without escaping.
         Dim QueryString = $"ContactID={ContactID}&AcademicYear={AcademicYear}"
-        Dim Results = Await GetModelListAsync(Of ServiceRequest_SelectWaitingBySchoolByAcademicYearModel)(QueryName, QueryString).ConfigureAwait(False)
-        Return Results
+        Return Await GetModelListAsync(Of ServiceRequest_SelectWaitingBySchoolByAcademicYearModel)(QueryName, QueryString).ConfigureAwait(False)
 
 
     End Function

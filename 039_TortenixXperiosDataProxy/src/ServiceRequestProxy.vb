@@ -136,36 +136,31 @@ Partial Public Class ServiceRequestProxy
 
     Public Async Function SelectApprovalRequiredByTeacherAsync(TeacherID As Guid) As Task(Of ServerModelListReplyContext(Of ServiceRequest_SelectApprovalRequiredByTeacherModel))
         Dim argsString = $"TeacherID={TeacherID}"
-        Dim ro = Await Me.GetModelListAsync(Of ServiceRequest_SelectApprovalRequiredByTeacherModel)("ServiceRequest/SelectApprovalRequiredByTeacher", argsString).ConfigureAwait(False)
-        Return ro
+        Return Await Me.GetModelListAsync(Of ServiceRequest_SelectApprovalRequiredByTeacherModel)("ServiceRequest/SelectApprovalRequiredByTeacher", argsString).ConfigureAwait(False)
     End Function
 
     Public Async Function GetServiceRequestModelListByAcademicYearAsync(AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of ServiceRequestModel))
         Dim argsString = $"AcademicYear={AcademicYear}"
 
-        Dim ro = Await Me.GetModelListAsync(Of ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByAcademicYear", argsString).ConfigureAwait(False)
-        Return ro
+        Return Await Me.GetModelListAsync(Of ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByAcademicYear", argsString).ConfigureAwait(False)
     End Function
 
     Public Async Function GetServiceRequestModelListByActivityRateAsync(ActivityRate As Guid) As Task(Of ServerModelListReplyContext(Of ServiceRequestModel))
         Dim argsString = $"ActivityRate={ActivityRate}"
 
-        Dim ro = Await Me.GetModelListAsync(Of ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByActivityRate", argsString).ConfigureAwait(False)
-        Return ro
+        Return Await Me.GetModelListAsync(Of ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByActivityRate", argsString).ConfigureAwait(False)
     End Function
 
     Public Async Function GetServiceRequestModelListByBookerAsync(Booker As Guid) As Task(Of ServerModelListReplyContext(Of ServiceRequestModel))
         Dim argsString = $"Booker={Booker}"
 
-        Dim ro = Await Me.GetModelListAsync(Of ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByBooker", argsString).ConfigureAwait(False)
-        Return ro
+        Return Await Me.GetModelListAsync(Of ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByBooker", argsString).ConfigureAwait(False)
     End Function
 
     Public Async Function GetServiceRequestModelListByDebtorAsync(Debtor As Guid) As Task(Of ServerModelListReplyContext(Of ServiceRequestModel))
         Dim argsString = $"Debtor={Debtor}"
 
-        Dim ro = Await Me.GetModelListAsync(Of ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByDebtor", argsString).ConfigureAwait(False)
-        Return ro
+        Return Await Me.GetModelListAsync(Of ServiceRequestModel)("ServiceRequest/GetServiceRequestModelListByDebtor", argsString).ConfigureAwait(False)
     End Function
 
 End Class

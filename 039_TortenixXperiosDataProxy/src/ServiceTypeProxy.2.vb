@@ -12,32 +12,28 @@ Partial Public Class ServiceTypeProxy
     Public Async Function GetServiceTypeModelListByNoteOfInterestAreaAsync(NoteOfInterestArea As Guid, ServiceTypeDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of ServiceTypeModel))
 
         Dim QueryString As String = String.Format("NoteOfInterestArea={0}&ServiceTypeDependantsMask={1}", NoteOfInterestArea, ServiceTypeDependantsMask)
-        Dim SR As ServerModelListReplyContext(Of ServiceTypeModel) = Await GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByNoteOfInterestArea", QueryString).ConfigureAwait(False)
-        Return SR
+        Return Await GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByNoteOfInterestArea", QueryString).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetServiceTypeModelListByTeacherActivityTypeAsync(TeacherActivityType As Guid, ServiceTypeDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of ServiceTypeModel))
 
         Dim QueryString As String = String.Format("TeacherActivityType={0}&ServiceTypeDependantsMask={1}", TeacherActivityType, ServiceTypeDependantsMask)
-        Dim SR As ServerModelListReplyContext(Of ServiceTypeModel) = Await GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByTeacherActivityType", QueryString).ConfigureAwait(False)
-        Return SR
+        Return Await GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByTeacherActivityType", QueryString).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetServiceTypeModelListByManagerAsync(Manager As Guid, ServiceTypeDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of ServiceTypeModel))
 
         Dim QueryString As String = String.Format("Manager={0}&ServiceTypeDependantsMask={1}", Manager, ServiceTypeDependantsMask)
-        Dim SR As ServerModelListReplyContext(Of ServiceTypeModel) = Await GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByManager", QueryString).ConfigureAwait(False)
-        Return SR
+        Return Await GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByManager", QueryString).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetServiceTypeModelListByAssistantManagerAsync(AssistantManager As Guid, ServiceTypeDependantsMask As Int32) As Task(Of ServerModelListReplyContext(Of ServiceTypeModel))
 
         Dim QueryString As String = String.Format("AssistantManager={0}&ServiceTypeDependantsMask={1}", AssistantManager, ServiceTypeDependantsMask)
-        Dim SR As ServerModelListReplyContext(Of ServiceTypeModel) = Await GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByAssistantManager", QueryString).ConfigureAwait(False)
-        Return SR
+        Return Await GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByAssistantManager", QueryString).ConfigureAwait(False)
 
     End Function
 
@@ -45,8 +41,7 @@ Partial Public Class ServiceTypeProxy
 
         ' The category byte is sent as a decimal from 0 to 255.
         Dim QueryString As String = String.Format("ServiceTypeCategory={0}&ServiceTypeDependantsMask={1}", ServiceTypeCategory, ServiceTypeDependantsMask)
-        Dim SR As ServerModelListReplyContext(Of ServiceTypeModel) = Await GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByServiceTypeCategory", QueryString).ConfigureAwait(False)
-        Return SR
+        Return Await GetModelListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeModelListByServiceTypeCategory", QueryString).ConfigureAwait(False)
 
     End Function
 

@@ -21,8 +21,7 @@ Partial Public Class ServiceTypeProxy
         Dim whereClause As String = $"{ParentTableName}.ResourceServiceType = '{ResourceServiceType}'"
         ' The reply from ServiceTypeLookupAsync is returned as is, with no filtering or null
         ' check here.
-        Dim retVal As ServerLKModelListReplyContext(Of LKServiceTypeModel) = Await Me.ServiceTypeLookupAsync(whereClause)
-        Return retVal
+        Return Await Me.ServiceTypeLookupAsync(whereClause)
     End Function
 
     ''' <summary>
@@ -34,8 +33,7 @@ Partial Public Class ServiceTypeProxy
         ' Same table choice and quoted Guid filter as the ResourceServiceType lookup.
         Dim ParentTableName As String = If(Me.UseMasterDatabase, "tblServiceTypeMaster", "tblServiceType")
         Dim whereClause As String = $"{ParentTableName}.Area = '{Area}'"
-        Dim retVal As ServerLKModelListReplyContext(Of LKServiceTypeModel) = Await Me.ServiceTypeLookupAsync(whereClause)
-        Return retVal
+        Return Await Me.ServiceTypeLookupAsync(whereClause)
     End Function
 
     ''' <summary>
@@ -47,8 +45,7 @@ Partial Public Class ServiceTypeProxy
         ' Same table choice and quoted Guid filter as the ResourceServiceType lookup.
         Dim ParentTableName As String = If(Me.UseMasterDatabase, "tblServiceTypeMaster", "tblServiceType")
         Dim whereClause As String = $"{ParentTableName}.Department = '{Department}'"
-        Dim retVal As ServerLKModelListReplyContext(Of LKServiceTypeModel) = Await Me.ServiceTypeLookupAsync(whereClause)
-        Return retVal
+        Return Await Me.ServiceTypeLookupAsync(whereClause)
     End Function
 
 #End Region
@@ -64,8 +61,7 @@ Partial Public Class ServiceTypeProxy
         Dim queryString As String = $"UserID={UserID}"
         ' ConfigureAwait(False) lets the rest of this method run off the caller's
         ' synchronization context. Nothing after the await uses that context.
-        Dim retVal As ServerModelListReplyContext(Of ServiceType_SelectWithdrawalRequestTasksModel) = Await Me.GetModelListAsync(Of ServiceType_SelectWithdrawalRequestTasksModel)("ServiceType/SelectWithdrawalRequestTasks", queryString).ConfigureAwait(False)
-        Return retVal
+        Return Await Me.GetModelListAsync(Of ServiceType_SelectWithdrawalRequestTasksModel)("ServiceType/SelectWithdrawalRequestTasks", queryString).ConfigureAwait(False)
     End Function
 
 #Region " Helper Methods  -  Not in Original Database Proxy "
@@ -79,8 +75,7 @@ Partial Public Class ServiceTypeProxy
         ' Same table choice and quoted Guid filter as the ResourceServiceType lookup.
         Dim ParentTableName As String = If(Me.UseMasterDatabase, "tblServiceTypeMaster", "tblServiceType")
         Dim whereClause As String = $"{ParentTableName}.LedgerCode = '{LedgerCode}'"
-        Dim retVal As ServerLKModelListReplyContext(Of LKServiceTypeModel) = Await Me.ServiceTypeLookupAsync(whereClause)
-        Return retVal
+        Return Await Me.ServiceTypeLookupAsync(whereClause)
     End Function
 
     ''' <summary>
@@ -92,8 +87,7 @@ Partial Public Class ServiceTypeProxy
         ' Same table choice and quoted Guid filter as the ResourceServiceType lookup.
         Dim ParentTableName As String = If(Me.UseMasterDatabase, "tblServiceTypeMaster", "tblServiceType")
         Dim whereClause As String = $"{ParentTableName}.NoteOfInterestArea = '{NoteOfInterestArea}'"
-        Dim retVal As ServerLKModelListReplyContext(Of LKServiceTypeModel) = Await Me.ServiceTypeLookupAsync(whereClause)
-        Return retVal
+        Return Await Me.ServiceTypeLookupAsync(whereClause)
     End Function
 
     ''' <summary>
@@ -105,8 +99,7 @@ Partial Public Class ServiceTypeProxy
         ' Same table choice and quoted Guid filter as the ResourceServiceType lookup.
         Dim ParentTableName As String = If(Me.UseMasterDatabase, "tblServiceTypeMaster", "tblServiceType")
         Dim whereClause As String = $"{ParentTableName}.TeacherActivityType = '{TeacherActivityType}'"
-        Dim retVal As ServerLKModelListReplyContext(Of LKServiceTypeModel) = Await Me.ServiceTypeLookupAsync(whereClause)
-        Return retVal
+        Return Await Me.ServiceTypeLookupAsync(whereClause)
     End Function
 #End Region
 

@@ -200,8 +200,7 @@ Partial Public Class ServiceTypeProxy
         If UseMasterDatabase Then
             TableName &= "Master"
         End If
-        Dim qry = "Select * from " & TableName
-        Return qry
+        Return "Select * from " & TableName
     End Function
 
     Public Async Function SelectChangeRequestTasksAsync(ByVal UserID As Guid) _

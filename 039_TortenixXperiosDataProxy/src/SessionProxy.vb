@@ -119,8 +119,7 @@ Public Class SessionProxy
     Public Function LookupSQL() As String
         Dim strTableName As String = "tblSession"
         If Me.UseMasterDatabase = True Then strTableName = strTableName & "Master"
-        Dim strSQL As String = "Select * from " & strTableName & ""
-        Return strSQL
+        Return "Select * from " & strTableName & ""
     End Function
 
 #End Region

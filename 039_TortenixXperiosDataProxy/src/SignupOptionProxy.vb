@@ -425,8 +425,7 @@ Public Class SignupOptionProxy
 		' By default one call returns at most 10000 records starting at 0. Callers page further by
 		' raising Offset. Booleans go into the query string as True or False.
 		Dim QueryParameters = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-		Dim ReplyObject = Await GetModelListAsync(Of SignupOptionModel)("SignupOption/GetSignupOptionModelList", QueryParameters).ConfigureAwait(False)
-		Return ReplyObject
+		Return Await GetModelListAsync(Of SignupOptionModel)("SignupOption/GetSignupOptionModelList", QueryParameters).ConfigureAwait(False)
 	End Function
 	''' <summary>
 	''' Get a signup option that relates to the unique key passed in
@@ -436,8 +435,7 @@ Public Class SignupOptionProxy
 	''' <remarks></remarks>
 	Public Async Function GetSignupOptionModelAsync(SignupOption As Guid) As Task(Of ServerModelReplyContext(Of SignupOptionModel))
 		Dim QueryParameters = $"SignupOption={SignupOption}"
-		Dim ReplyObject = Await GetModelAsync(Of SignupOptionModel)("SignupOption", QueryParameters).ConfigureAwait(False)
-		Return ReplyObject
+		Return Await GetModelAsync(Of SignupOptionModel)("SignupOption", QueryParameters).ConfigureAwait(False)
 	End Function
 	''' <summary>
 	''' Posts a signup option
@@ -486,8 +484,7 @@ Public Class SignupOptionProxy
 	''' <param name="Owner">The current owner account no</param>
 	''' <returns>ServerLKModelListReplyContext(Of SignupOptionModel)</returns>
 	Public Async Function GetSignupOptionToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of SignupOptionModel))
-		Dim ReplyObject = Await GetToSyncAsync(Of SignupOptionModel)("SignupOption", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-		Return ReplyObject
+		Return Await GetToSyncAsync(Of SignupOptionModel)("SignupOption", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
 	End Function
 	''' <summary>
 	''' Update the local database with the passed in SignupOptionModel record
@@ -498,8 +495,7 @@ Public Class SignupOptionProxy
 	Public Async Function UpdateSignupOptionToSyncAsync(RecordInSync As Boolean, SignupOptionModel As SignupOptionModel) As Task(Of ServerReplyContext)
 		' A single model goes through the list path, so it gets the same
 		' select-then-insert-or-update handling and a transaction of its own.
-		Dim ReturnValue = Await UpdateSignupOptionListToSyncAsync(RecordInSync, New List(Of SignupOptionModel) From {SignupOptionModel})
-		Return ReturnValue
+		Return Await UpdateSignupOptionListToSyncAsync(RecordInSync, New List(Of SignupOptionModel) From {SignupOptionModel})
 	End Function
 
 End Class

@@ -157,60 +157,51 @@ Partial Public Class StudyMemberItemProxy
     ''' </summary>
     Public Async Function GetStudyMemberItemModelListByStudyMemberAsync(ByVal StudyMember As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
         Dim customMethodParameters As String = String.Format("StudyMember={0}", StudyMember)
-        Dim modelReply As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByStudyMember", customMethodParameters).ConfigureAwait(False)
-        Return modelReply
+        Return Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByStudyMember", customMethodParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetStudyMemberItemModelListBySubsidyAsync(ByVal Subsidy As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
         Dim customMethodParameters As String = String.Format("Subsidy={0}", Subsidy)
-        Dim modelReply As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListBySubsidy", customMethodParameters).ConfigureAwait(False)
-        Return modelReply
+        Return Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListBySubsidy", customMethodParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetStudyMemberItemModelListAsync(Optional ByVal IncludeArchive As Boolean = False, Optional ByVal Offset As Integer = 0, Optional ByVal Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
         ' Offset and Take are passed through unchanged. The default Take of 10000 limits how many
         ' rows one call requests.
         Dim customMethodParameters As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim modelReply As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelList", customMethodParameters).ConfigureAwait(False)
-        Return modelReply
+        Return Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelList", customMethodParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetStudyMemberItemModelAsync(ByVal StudyMemberItem As Guid) As Task(Of ServerModelReplyContext(Of StudyMemberItemModel))
         Dim customMethodParameters As String = String.Format("StudyMemberItem={0}", StudyMemberItem)
         ' A single model is fetched from the base StudyMemberItem route rather than a named list
         ' method.
-        Dim modelReply As ServerModelReplyContext(Of StudyMemberItemModel) = Await GetModelAsync(Of StudyMemberItemModel)("StudyMemberItem", customMethodParameters).ConfigureAwait(False)
-        Return modelReply
+        Return Await GetModelAsync(Of StudyMemberItemModel)("StudyMemberItem", customMethodParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetStudyMemberItemModelListByActivityPlanAsync(ByVal ActivityPlan As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
         Dim customMethodParameters As String = String.Format("ActivityPlan={0}", ActivityPlan)
-        Dim modelReply As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByActivityPlan", customMethodParameters).ConfigureAwait(False)
-        Return modelReply
+        Return Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByActivityPlan", customMethodParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetStudyMemberItemModelListByBursary1Async(ByVal Bursary1 As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
         Dim customMethodParameters As String = String.Format("Bursary1={0}", Bursary1)
-        Dim modelReply As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByBursary1", customMethodParameters).ConfigureAwait(False)
-        Return modelReply
+        Return Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByBursary1", customMethodParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetStudyMemberItemModelListByBursary2Async(ByVal Bursary2 As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
         Dim customMethodParameters As String = String.Format("Bursary2={0}", Bursary2)
-        Dim modelReply As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByBursary2", customMethodParameters).ConfigureAwait(False)
-        Return modelReply
+        Return Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByBursary2", customMethodParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetStudyMemberItemModelListByRemissionAsync(ByVal Remission As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
         Dim customMethodParameters As String = String.Format("Remission={0}", Remission)
-        Dim modelReply As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByRemission", customMethodParameters).ConfigureAwait(False)
-        Return modelReply
+        Return Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByRemission", customMethodParameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetStudyMemberItemModelListByStudyItemAsync(ByVal StudyItem As Guid) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
         Dim customMethodParameters As String = String.Format("StudyItem={0}", StudyItem)
-        Dim modelReply As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByStudyItem", customMethodParameters).ConfigureAwait(False)
-        Return modelReply
+        Return Await GetModelListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemModelListByStudyItem", customMethodParameters).ConfigureAwait(False)
     End Function
 
 #End Region
@@ -265,8 +256,7 @@ Partial Public Class StudyMemberItemProxy
     ''' customer, owner and split mode, with Offset and Take controlling the page.
     ''' </summary>
     Public Async Function GetStudyMemberItemToSyncAsync(ByVal LastSyncDateTime As DateTime, ByVal Offset As Integer, Take As Integer, ByVal CustomerID As Guid, ByVal Owner As Guid, ByVal SyncSplitMode As Core.DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of StudyMemberItemModel))
-        Dim toSyncReply As ServerLKModelListReplyContext(Of StudyMemberItemModel) = Await GetToSyncAsync(Of StudyMemberItemModel)("StudyMemberItem", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return toSyncReply
+        Return Await GetToSyncAsync(Of StudyMemberItemModel)("StudyMemberItem", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -274,8 +264,7 @@ Partial Public Class StudyMemberItemProxy
     ''' transaction and upsert path.
     ''' </summary>
     Public Async Function UpdateStudyMemberItemToSyncAsync(ByVal RecordInSync As Boolean, ByVal StudyMemberItemModel As StudyMemberItemModel) As Task(Of ServerReplyContext)
-        Dim updateReply As ServerReplyContext = Await UpdateStudyMemberItemListToSyncAsync(RecordInSync, New List(Of StudyMemberItemModel) From {StudyMemberItemModel})
-        Return updateReply
+        Return Await UpdateStudyMemberItemListToSyncAsync(RecordInSync, New List(Of StudyMemberItemModel) From {StudyMemberItemModel})
     End Function
 
     ''' <summary>

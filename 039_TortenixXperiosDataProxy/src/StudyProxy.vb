@@ -470,34 +470,29 @@ Public Class StudyProxy
         ' Take defaults to 10000 records per call. IncludeArchive controls whether archived
         ' studies are returned.
         Dim parameters As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim reply As ServerModelListReplyContext(Of StudyModel) = Await GetModelListAsync(Of StudyModel)("Study/GetStudyModelList", parameters).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of StudyModel)("Study/GetStudyModelList", parameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetStudyModelAsync(Study As Guid, StudyDependantsMask As Integer) As Task(Of ServerModelReplyContext(Of StudyModel))
         ' StudyDependantsMask is passed to the service unchanged.
         Dim parameters As String = $"Study={Study}&StudyDependantsMask={StudyDependantsMask}"
-        Dim reply As ServerModelReplyContext(Of StudyModel) = Await GetModelAsync(Of StudyModel)("Study", parameters).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelAsync(Of StudyModel)("Study", parameters).ConfigureAwait(False)
     End Function
 
 
     Public Async Function GetStudyModelListByAcademicYearAsync(AcademicYear As Guid, StudyDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of StudyModel))
         Dim parameters As String = $"AcademicYear={AcademicYear}&StudyDependantsMask={StudyDependantsMask}"
-        Dim reply As ServerModelListReplyContext(Of StudyModel) = Await GetModelListAsync(Of StudyModel)("Study/GetStudyModelListByAcademicYear", parameters).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of StudyModel)("Study/GetStudyModelListByAcademicYear", parameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetStudyModelListByServiceTypeAsync(ServiceType As Guid, StudyDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of StudyModel))
         Dim parameters As String = $"ServiceType={ServiceType}&StudyDependantsMask={StudyDependantsMask}"
-        Dim reply As ServerModelListReplyContext(Of StudyModel) = Await GetModelListAsync(Of StudyModel)("Study/GetStudyModelListByServiceType", parameters).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of StudyModel)("Study/GetStudyModelListByServiceType", parameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetStudyModelListByVATCodeAsync(VATCode As Guid, StudyDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of StudyModel))
         Dim parameters As String = $"VATCode={VATCode}&StudyDependantsMask={StudyDependantsMask}"
-        Dim reply As ServerModelListReplyContext(Of StudyModel) = Await GetModelListAsync(Of StudyModel)("Study/GetStudyModelListByVATCode", parameters).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of StudyModel)("Study/GetStudyModelListByVATCode", parameters).ConfigureAwait(False)
     End Function
 
 

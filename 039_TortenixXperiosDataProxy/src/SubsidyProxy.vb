@@ -135,8 +135,7 @@ Public Class SubsidyProxy
     ''' rules.
     ''' </summary>
     Public Async Function UpdateSubsidyToSyncAsync(RecordInSync As Boolean, SubsidyModel As SubsidyModel) As Task(Of ServerReplyContext)
-        Dim reply = Await UpdateSubsidyListToSyncAsync(RecordInSync, New List(Of SubsidyModel) From {SubsidyModel})
-        Return reply
+        Return Await UpdateSubsidyListToSyncAsync(RecordInSync, New List(Of SubsidyModel) From {SubsidyModel})
     End Function
 #End Region
 
@@ -466,8 +465,7 @@ Public Class SubsidyProxy
     Public Async Function SubsidyLookupBySchoolIDAsync(SchoolID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKSubsidyModel))
         Dim tableName As String = If(UseMasterDatabase, "tblSubsidyMaster", "tblSubsidy")
 
-        Dim listReply = Await SubsidyLookupAsync(String.Format("{0}.SchoolID = '{1}'", tableName, SchoolID))
-        Return listReply
+        Return Await SubsidyLookupAsync(String.Format("{0}.SchoolID = '{1}'", tableName, SchoolID))
     End Function
 #End Region
 

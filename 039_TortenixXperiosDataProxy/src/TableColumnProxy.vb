@@ -125,8 +125,7 @@ Public Class TableColumnProxy
         Dim StrTableName = "tblTableColumn"
         If UseMasterDatabase = True Then StrTableName &= "Master"
 
-        Dim result As String = "Select * from " & StrTableName & ""
-        Return result
+        Return "Select * from " & StrTableName & ""
 
 
     End Function
@@ -139,8 +138,7 @@ Public Class TableColumnProxy
         Dim TableColumnModels As New Generic.List(Of TableColumnModel)
         TableColumnModels.Add(TableColumnModel)
 
-        Dim ReplyContext = Await UpdateTableColumnListToSyncAsync(RecordInSync, TableColumnModels)
-        Return ReplyContext
+        Return Await UpdateTableColumnListToSyncAsync(RecordInSync, TableColumnModels)
 
     End Function
 
@@ -517,32 +515,28 @@ Public Class TableColumnProxy
 
         ' Booleans format as True or False, for example IncludeArchive=True&Offset=0&Take=50.
         Dim Predicate As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim ResponseContext = Await GetListAsync(Of TableColumnModel)("TableColumn/GetTableColumnList", Predicate).ConfigureAwait(False)
-        Return ResponseContext
+        Return Await GetListAsync(Of TableColumnModel)("TableColumn/GetTableColumnList", Predicate).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetTableColumnAsync(ColumnID As System.Guid, TableColumnDependantsMask As Integer) As Task(Of ServerModelReplyContext(Of TableColumnModel))
 
         Dim Predicate As String = String.Format("ColumnID={0}&TableColumnDependantsMask={1}", ColumnID, TableColumnDependantsMask)
-        Dim ResponseContext = Await GetAsync(Of TableColumnModel)("TableColumn", Predicate).ConfigureAwait(False)
-        Return ResponseContext
+        Return Await GetAsync(Of TableColumnModel)("TableColumn", Predicate).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetTableColumnByTableIDAsync(TableID As System.Guid, TableColumnDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TableColumnModel))
 
         Dim Predicate As String = String.Format("TableID={0}&TableColumnDependantsMask={1}", TableID, TableColumnDependantsMask)
-        Dim ResponseContext = Await GetListAsync(Of TableColumnModel)("TableColumn/GetTableColumnByTableID", Predicate).ConfigureAwait(False)
-        Return ResponseContext
+        Return Await GetListAsync(Of TableColumnModel)("TableColumn/GetTableColumnByTableID", Predicate).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetTableColumnByTableIDColumnNameAsync(TableID As System.Guid, ColumnName As String, TableColumnDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TableColumnModel))
 
         Dim Predicate As String = String.Format("TableID={0}&ColumnName={1}&TableColumnDependantsMask={2}", TableID, Uri.EscapeDataString(If(ColumnName, String.Empty)), TableColumnDependantsMask)
-        Dim ResponseContext = Await GetListAsync(Of TableColumnModel)("TableColumn/GetTableColumnByTableIDColumnName", Predicate).ConfigureAwait(False)
-        Return ResponseContext
+        Return Await GetListAsync(Of TableColumnModel)("TableColumn/GetTableColumnByTableIDColumnName", Predicate).ConfigureAwait(False)
 
     End Function
 
@@ -590,8 +584,7 @@ Public Class TableColumnProxy
     ''' </summary>
     Public Async Function GetTableColumnToSyncAsync(LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, CustomerID As System.Guid, Owner As System.Guid, SyncSplitMode As SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of TableColumnModel))
 
-        Dim ResponseContext = Await GetToSyncAsync(Of TableColumnModel)("TableColumn", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return ResponseContext
+        Return Await GetToSyncAsync(Of TableColumnModel)("TableColumn", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
 
     End Function
 

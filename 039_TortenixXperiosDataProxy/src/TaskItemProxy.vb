@@ -546,8 +546,7 @@ Public Class TaskItemProxy
 
     Public Async Function GetTaskItemModelAsync(TaskItem As Guid) As Task(Of ServerModelReplyContext(Of TaskItemModel))
         Dim Parameters = String.Format("TaskItem={0}", TaskItem)
-        Dim result = Await GetModelAsync(Of TaskItemModel)("TaskItem", Parameters).ConfigureAwait(False)
-        Return result
+        Return Await GetModelAsync(Of TaskItemModel)("TaskItem", Parameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetTaskItemModelListByRaisedByContactIDAsync(RaisedByContactID As Guid) As Task(Of ServerModelListReplyContext(Of TaskItemModel))

@@ -16,8 +16,7 @@ Partial Public Class TeacherPayClaimProxy
         Dim place As String = String.Format("TeacherID={0}", TeacherID)
         ' ConfigureAwait(False) resumes off the caller's context, so callers that block on
         ' this task cannot deadlock waiting for it.
-        Dim m As ServerModelListReplyContext(Of TeacherPayClaim_SetPayProcessedModel) = Await GetModelListAsync(Of TeacherPayClaim_SetPayProcessedModel)("TeacherPayClaim/SetPayProcessed", place).ConfigureAwait(False)
-        Return m
+        Return Await GetModelListAsync(Of TeacherPayClaim_SetPayProcessedModel)("TeacherPayClaim/SetPayProcessed", place).ConfigureAwait(False)
     End Function
 
 #End Region

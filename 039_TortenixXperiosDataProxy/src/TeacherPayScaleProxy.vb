@@ -123,8 +123,7 @@ Public Class TeacherPayScaleProxy
     If UseMasterDatabase Then
       TableName = TableName & "Master"
     End If
-    Dim sSQL As String = "Select * from " & TableName & ""
-    Return sSQL
+    Return "Select * from " & TableName & ""
   End Function
 
   Public Async Function UpdateTeacherPayScaleToSyncAsync(RecordInSync As Boolean, TeacherPayScaleModel As TeacherPayScaleModel) As Task(Of ServerReplyContext)

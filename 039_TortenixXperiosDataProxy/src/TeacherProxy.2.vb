@@ -16,16 +16,14 @@ Partial Public Class TeacherProxy
         Dim param As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
         ' ConfigureAwait(False) lets the continuation resume on any thread, so nothing after the
         ' await may depend on the caller's context.
-        Dim retVal As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelList", param).ConfigureAwait(False)
-        Return retVal
+        Return Await GetModelListAsync(Of TeacherModel)("Teacher/GetTeacherModelList", param).ConfigureAwait(False)
     End Function
 
     Public Async Function GetTeacherModelAsync(ByVal TeacherID As System.Guid, ByVal TeacherDependantsMask As Integer, ByVal IncludeContact As Boolean) As Task(Of ServerModelReplyContext(Of TeacherModel))
         ' A Guid interpolates in hyphenated hex form, so it needs no escaping either.
         Dim param As String = $"TeacherID={TeacherID}&TeacherDependantsMask={TeacherDependantsMask}&IncludeContact={IncludeContact}"
         ' Unlike the list calls, this uses the bare "Teacher" route with no action segment.
-        Dim retVal As ServerModelReplyContext(Of TeacherModel) = Await GetModelAsync(Of TeacherModel)($"Teacher", param).ConfigureAwait(False)
-        Return retVal
+        Return Await GetModelAsync(Of TeacherModel)($"Teacher", param).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -33,26 +31,22 @@ Partial Public Class TeacherProxy
     ''' </summary>
     Public Async Function GetTeacherModelListByLineManagerAsync(ByVal LineManager As System.Guid, ByVal TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
         Dim param As String = $"LineManager={LineManager}&TeacherDependantsMask={TeacherDependantsMask}"
-        Dim retVal As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)($"Teacher/GetTeacherModelListByLineManager", param).ConfigureAwait(False)
-        Return retVal
+        Return Await GetModelListAsync(Of TeacherModel)($"Teacher/GetTeacherModelListByLineManager", param).ConfigureAwait(False)
     End Function
 
     Public Async Function GetTeacherModelListByAreaAsync(ByVal Area As System.Guid, ByVal TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
         Dim param As String = $"Area={Area}&TeacherDependantsMask={TeacherDependantsMask}"
-        Dim retVal As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)($"Teacher/GetTeacherModelListByArea", param).ConfigureAwait(False)
-        Return retVal
+        Return Await GetModelListAsync(Of TeacherModel)($"Teacher/GetTeacherModelListByArea", param).ConfigureAwait(False)
     End Function
 
     Public Async Function GetTeacherModelListByTeacherIDAsync(ByVal TeacherID As System.Guid, ByVal TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
         Dim param As String = $"TeacherID={TeacherID}&TeacherDependantsMask={TeacherDependantsMask}"
-        Dim retVal As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)($"Teacher/GetTeacherModelListByTeacherID", param).ConfigureAwait(False)
-        Return retVal
+        Return Await GetModelListAsync(Of TeacherModel)($"Teacher/GetTeacherModelListByTeacherID", param).ConfigureAwait(False)
     End Function
 
     Public Async Function GetTeacherModelListByFacultyAsync(ByVal Faculty As System.Guid, ByVal TeacherDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of TeacherModel))
         Dim param As String = $"Faculty={Faculty}&TeacherDependantsMask={TeacherDependantsMask}"
-        Dim retVal As ServerModelListReplyContext(Of TeacherModel) = Await GetModelListAsync(Of TeacherModel)($"Teacher/GetTeacherModelListByFaculty", param).ConfigureAwait(False)
-        Return retVal
+        Return Await GetModelListAsync(Of TeacherModel)($"Teacher/GetTeacherModelListByFaculty", param).ConfigureAwait(False)
     End Function
 
 End Class

@@ -108,8 +108,7 @@ Public Class TeachingContractProxy
         End If
 
         ' Returns an unfiltered select, and callers append their own where and order by clauses.
-        Dim sql As String = "Select * from " & TableBaseName & ""
-        Return sql
+        Return "Select * from " & TableBaseName & ""
     End Function
 
     ''' <summary>
@@ -479,8 +478,7 @@ Public Class TeachingContractProxy
     Public Async Function UpdateTeachingContractToSyncAsync(RecordInSync As Boolean, TeachingContractModel As TeachingContractModel) As Task(Of ServerReplyContext)
         ' A single model is wrapped in a one-element list so it follows the same upsert path and
         ' timestamp rules as the list method.
-        Dim sc As ServerReplyContext = Await UpdateTeachingContractListToSyncAsync(RecordInSync, New List(Of TeachingContractModel)({TeachingContractModel}))
-        Return sc
+        Return Await UpdateTeachingContractListToSyncAsync(RecordInSync, New List(Of TeachingContractModel)({TeachingContractModel}))
     End Function
 
 End Class

@@ -12,8 +12,7 @@ Public Class TextAnalyticsProxy
             ' The text goes in the form body as the Text field; the score comes back as a Double.
             PostBody = String.Format("Text={0}", Uri.EscapeDataString(If(Text, String.Empty)))
             ' Call to the server
-            Dim lvReplyContext = Await GetObjectAsync(Of Double)("TextAnalytics/GetTextSentiment", PostBody).ConfigureAwait(False)
-            Return lvReplyContext
+            Return Await GetObjectAsync(Of Double)("TextAnalytics/GetTextSentiment", PostBody).ConfigureAwait(False)
         Catch ex As Exception
             Throw
         End Try

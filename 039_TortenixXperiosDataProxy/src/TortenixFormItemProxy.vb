@@ -116,8 +116,7 @@ Partial Public Class TortenixFormItemProxy
 
 
     Public Async Function UpdateTortenixFormItemToSyncAsync(RecordInSync As Boolean, TortenixFormItemModel As TortenixFormItemModel) As Task(Of ServerReplyContext)
-        Dim RVal = Await UpdateTortenixFormItemListToSyncAsync(RecordInSync, New List(Of Xperios.Models.TortenixFormItemModel) From {TortenixFormItemModel})
-        Return RVal
+        Return Await UpdateTortenixFormItemListToSyncAsync(RecordInSync, New List(Of Xperios.Models.TortenixFormItemModel) From {TortenixFormItemModel})
     End Function
 
     ''' <summary>
@@ -421,24 +420,21 @@ Partial Public Class TortenixFormItemProxy
     Public Async Function GetTortenixFormItemModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of TortenixFormItemModel))
         Dim URL As String
         URL = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim RetVal = Await GetModelListAsync(Of TortenixFormItemModel)("TortenixFormItem/GetTortenixFormItemModelList", URL).ConfigureAwait(False)
-        Return RetVal
+        Return Await GetModelListAsync(Of TortenixFormItemModel)("TortenixFormItem/GetTortenixFormItemModelList", URL).ConfigureAwait(False)
     End Function
 
 
     Public Async Function GetTortenixFormItemModelAsync(TortenixFormItem As Guid) As Task(Of ServerModelReplyContext(Of TortenixFormItemModel))
         Dim URL As String
         URL = $"TortenixFormItem={TortenixFormItem}"
-        Dim RetVal = Await GetModelAsync(Of TortenixFormItemModel)("TortenixFormItem", URL).ConfigureAwait(False)
-        Return RetVal
+        Return Await GetModelAsync(Of TortenixFormItemModel)("TortenixFormItem", URL).ConfigureAwait(False)
     End Function
 
 
     Public Async Function GetTortenixFormItemModelListByTortenixFormAsync(TortenixForm As Guid) As Task(Of ServerModelListReplyContext(Of TortenixFormItemModel))
         Dim URL As String
         URL = $"TortenixForm={TortenixForm}"
-        Dim RetVal = Await GetModelListAsync(Of TortenixFormItemModel)("TortenixFormItem/GetTortenixFormItemModelListByTortenixForm", URL).ConfigureAwait(False)
-        Return RetVal
+        Return Await GetModelListAsync(Of TortenixFormItemModel)("TortenixFormItem/GetTortenixFormItemModelListByTortenixForm", URL).ConfigureAwait(False)
     End Function
 
 
@@ -481,8 +477,7 @@ Partial Public Class TortenixFormItemProxy
     ''' for this entity.
     ''' </summary>
     Public Async Function GetTortenixFormItemToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of TortenixFormItemModel))
-        Dim RVal = Await GetToSyncAsync(Of TortenixFormItemModel)("TortenixFormItem", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return RVal
+        Return Await GetToSyncAsync(Of TortenixFormItemModel)("TortenixFormItem", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 #End Region
 

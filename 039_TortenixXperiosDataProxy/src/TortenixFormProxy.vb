@@ -360,14 +360,12 @@ Partial Public Class TortenixFormProxy
     Public Async Function GetTortenixFormModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of TortenixFormModel))
         ' Sent as a query string. Take defaults to 10000, so larger sets need Offset paging.
         Dim parameters = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim results = Await GetModelListAsync(Of TortenixFormModel)("TortenixForm/GetTortenixFormModelList", parameters).ConfigureAwait(False)
-        Return results
+        Return Await GetModelListAsync(Of TortenixFormModel)("TortenixForm/GetTortenixFormModelList", parameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetTortenixFormModelAsync(TortenixForm As Guid, TortenixFormDependantsMask As Integer) As Task(Of ServerModelReplyContext(Of TortenixFormModel))
         Dim parameters = $"TortenixForm={TortenixForm}&TortenixFormDependantsMask={TortenixFormDependantsMask}"
-        Dim results = Await GetModelAsync(Of TortenixFormModel)("TortenixForm", parameters).ConfigureAwait(False)
-        Return results
+        Return Await GetModelAsync(Of TortenixFormModel)("TortenixForm", parameters).ConfigureAwait(False)
     End Function
 #End Region
 
@@ -403,8 +401,7 @@ Partial Public Class TortenixFormProxy
 
 #Region "Incremental Sync"
     Public Async Function GetTortenixFormToSyncAsync(LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of TortenixFormModel))
-        Dim results = Await GetToSyncAsync(Of TortenixFormModel)("TortenixForm", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return results
+        Return Await GetToSyncAsync(Of TortenixFormModel)("TortenixForm", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateTortenixFormToSyncAsync(RecordInSync As Boolean, TortenixFormModel As TortenixFormModel) As Task(Of ServerReplyContext)

@@ -25,28 +25,24 @@ Partial Public Class TranslationLanguageProxy
 
     Public Async Function SelectByTranslationDscAsync(LanguageCode As String, TranslationLanguageDsc As String) As Task(Of ServerModelListReplyContext(Of TranslationLanguage_SelectByTranslationDscModel))
         Dim url As String = String.Format("LanguageCode={0}&TranslationLanguageDsc={1}", Uri.EscapeDataString(If(LanguageCode, String.Empty)), Uri.EscapeDataString(If(TranslationLanguageDsc, String.Empty)))
-        Dim reply As ServerModelListReplyContext(Of TranslationLanguage_SelectByTranslationDscModel) = Await GetModelListAsync(Of TranslationLanguage_SelectByTranslationDscModel)("TranslationLanguage/SelectByTranslationDsc", url).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of TranslationLanguage_SelectByTranslationDscModel)("TranslationLanguage/SelectByTranslationDsc", url).ConfigureAwait(False)
     End Function
 
     Public Async Function GetTranslationLanguageModelListAsync(Optional ByVal IncludeArchive As Boolean = False, Optional ByVal Offset As Integer = 0, Optional ByVal Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of TranslationLanguageModel))
         ' Booleans format as "True"/"False". The defaults give
         ' "IncludeArchive=False&Offset=0&Take=10000".
         Dim url As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim reply As ServerModelListReplyContext(Of TranslationLanguageModel) = Await GetModelListAsync(Of TranslationLanguageModel)("TranslationLanguage/GetTranslationLanguageModelList", url).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of TranslationLanguageModel)("TranslationLanguage/GetTranslationLanguageModelList", url).ConfigureAwait(False)
     End Function
 
     Public Async Function GetTranslationLanguageModelAsync(ByVal TranslationLanguage As Guid) As Task(Of ServerModelReplyContext(Of TranslationLanguageModel))
         Dim URL As String = String.Format("TranslationLanguage={0}", TranslationLanguage)
-        Dim reply As ServerModelReplyContext(Of TranslationLanguageModel) = Await GetModelAsync(Of TranslationLanguageModel)("TranslationLanguage", URL).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelAsync(Of TranslationLanguageModel)("TranslationLanguage", URL).ConfigureAwait(False)
     End Function
 
     Public Async Function GetTranslationLanguageModelListByTranslationAsync(ByVal Translation As Guid) As Task(Of ServerModelListReplyContext(Of TranslationLanguageModel))
         Dim url As String = String.Format("Translation={0}", Translation)
-        Dim reply As ServerModelListReplyContext(Of TranslationLanguageModel) = Await GetModelListAsync(Of TranslationLanguageModel)("TranslationLanguage/GetTranslationLanguageModelListByTranslation", url).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of TranslationLanguageModel)("TranslationLanguage/GetTranslationLanguageModelListByTranslation", url).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateTranslationLanguageModelAsync(ByVal TranslationLanguageModel As TranslationLanguageModel) As Task(Of ServerReplyContext)

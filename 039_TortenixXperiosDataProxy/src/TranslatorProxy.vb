@@ -10,8 +10,7 @@ Public Class TranslatorProxy
             ' call separately.
             PostBody = String.Format("LanguageCode={0}", Uri.EscapeDataString(If(LanguageCode, String.Empty)))
             ' Call to the server
-            Dim lvReplyContext = Await GetObjectAsync(Of String)("Translator/TranslateText", PostBody, Text).ConfigureAwait(False)
-            Return lvReplyContext
+            Return Await GetObjectAsync(Of String)("Translator/TranslateText", PostBody, Text).ConfigureAwait(False)
         Catch ex As Exception
             Throw
         End Try

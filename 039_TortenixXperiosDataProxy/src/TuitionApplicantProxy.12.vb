@@ -8,8 +8,7 @@ Partial Public Class TuitionApplicantProxy
 
     Public Async Function RemoveApplicantWithIntegrityAsync(TuitionApplicant As Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicant_RemoveApplicantWithIntegrityModel))
         Dim QueryString As String = String.Format("TuitionApplicant={0}", TuitionApplicant)
-        Dim ModelList As ServerModelListReplyContext(Of TuitionApplicant_RemoveApplicantWithIntegrityModel) = Await GetModelListAsync(Of TuitionApplicant_RemoveApplicantWithIntegrityModel)("TuitionApplicant/RemoveApplicantWithIntegrity", QueryString).ConfigureAwait(False)
-        Return ModelList
+        Return Await GetModelListAsync(Of TuitionApplicant_RemoveApplicantWithIntegrityModel)("TuitionApplicant/RemoveApplicantWithIntegrity", QueryString).ConfigureAwait(False)
     End Function
 
 #End Region
@@ -20,8 +19,7 @@ Partial Public Class TuitionApplicantProxy
     Public Async Function GetTuitionApplicantModelListByPupilIDStatusAsync(PupilID As Guid?, Status As String) As Task(Of ServerModelListReplyContext(Of TuitionApplicantModel))
         ' A Nothing PupilID formats as an empty value ("PupilID=&Status=...").
         Dim QueryString As String = String.Format("PupilID={0}&Status={1}", PupilID, Uri.EscapeDataString(If(Status, String.Empty)))
-        Dim ModelList As ServerModelListReplyContext(Of TuitionApplicantModel) = Await GetModelListAsync(Of TuitionApplicantModel)("TuitionApplicant/GetTuitionApplicantModelListByPupilIDStatus", QueryString).ConfigureAwait(False)
-        Return ModelList
+        Return Await GetModelListAsync(Of TuitionApplicantModel)("TuitionApplicant/GetTuitionApplicantModelListByPupilIDStatus", QueryString).ConfigureAwait(False)
     End Function
 
 #End Region
@@ -32,8 +30,7 @@ Partial Public Class TuitionApplicantProxy
     Public Async Function GetTuitionApplicantModelListByActivityPlanAcademicYearAsync(ActivityPlan As Guid?, AcademicYear As Guid?) As Task(Of ServerModelListReplyContext(Of TuitionApplicantModel))
         ' Either Guid left as Nothing is sent as an empty parameter value.
         Dim QueryString As String = String.Format("ActivityPlan={0}&AcademicYear={1}", ActivityPlan, AcademicYear)
-        Dim ModelList As ServerModelListReplyContext(Of TuitionApplicantModel) = Await GetModelListAsync(Of TuitionApplicantModel)("TuitionApplicant/GetTuitionApplicantModelListByActivityPlanAcademicYear", QueryString).ConfigureAwait(False)
-        Return ModelList
+        Return Await GetModelListAsync(Of TuitionApplicantModel)("TuitionApplicant/GetTuitionApplicantModelListByActivityPlanAcademicYear", QueryString).ConfigureAwait(False)
     End Function
 
 #End Region
@@ -82,8 +79,7 @@ Partial Public Class TuitionApplicantProxy
 
     Public Async Function GetTuitionApplicantToSyncAsync(LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of TuitionApplicantModel))
         ' Records come in pages selected by Offset and Take.
-        Dim ModelList As ServerLKModelListReplyContext(Of TuitionApplicantModel) = Await GetToSyncAsync(Of TuitionApplicantModel)("TuitionApplicant", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return ModelList
+        Return Await GetToSyncAsync(Of TuitionApplicantModel)("TuitionApplicant", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
 #End Region

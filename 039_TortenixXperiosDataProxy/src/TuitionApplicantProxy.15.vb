@@ -104,8 +104,7 @@ Partial Public Class TuitionApplicantProxy
     Public Async Function SelectAnnualSummaryByTeacherAsync(TeacherID As Guid, AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicant_SelectAnnualSummaryByTeacherModel))
 
         Dim QueryString As String = String.Format("TeacherID={0}&AcademicYear={1}", TeacherID, AcademicYear)
-        Dim ReplyContext = Await GetModelListAsync(Of TuitionApplicant_SelectAnnualSummaryByTeacherModel)("TuitionApplicant/SelectAnnualSummaryByTeacher", QueryString).ConfigureAwait(False)
-        Return ReplyContext
+        Return Await GetModelListAsync(Of TuitionApplicant_SelectAnnualSummaryByTeacherModel)("TuitionApplicant/SelectAnnualSummaryByTeacher", QueryString).ConfigureAwait(False)
 
     End Function
 

@@ -37,38 +37,32 @@ Inherits TortenixBaseProxy
     Public Async Function TuitionApplicantLookupByAcademicYearAsync(ByVal AcademicYear As Guid) As Task(Of ServerLKModelListReplyContext(Of LKTuitionApplicantModel))
         Dim TableName As String = If(UseMasterDatabase, "tblTuitionApplicantMaster", "tblTuitionApplicant")
         ' The list reply, including any failure, is returned unchanged.
-        Dim locrepl = Await TuitionApplicantLookupAsync(String.Format("{0}.AcademicYear = '{1}'", TableName, AcademicYear))
-        Return locrepl
+        Return Await TuitionApplicantLookupAsync(String.Format("{0}.AcademicYear = '{1}'", TableName, AcademicYear))
     End Function
 
     Public Async Function TuitionApplicantLookupByActivityAsync(ByVal Activity As Guid) As Task(Of ServerLKModelListReplyContext(Of LKTuitionApplicantModel))
         Dim TableName As String = If(UseMasterDatabase, "tblTuitionApplicantMaster", "tblTuitionApplicant")
-        Dim locrepl = Await TuitionApplicantLookupAsync(String.Format("{0}.Activity = '{1}'", TableName, Activity))
-        Return locrepl
+        Return Await TuitionApplicantLookupAsync(String.Format("{0}.Activity = '{1}'", TableName, Activity))
     End Function
 
     Public Async Function TuitionApplicantLookupByActivityPlanAsync(ByVal ActivityPlan As Guid) As Task(Of ServerLKModelListReplyContext(Of LKTuitionApplicantModel))
         Dim TableName As String = If(UseMasterDatabase, "tblTuitionApplicantMaster", "tblTuitionApplicant")
-        Dim locrepl = Await TuitionApplicantLookupAsync(String.Format("{0}.ActivityPlan = '{1}'", TableName, ActivityPlan))
-        Return locrepl
+        Return Await TuitionApplicantLookupAsync(String.Format("{0}.ActivityPlan = '{1}'", TableName, ActivityPlan))
     End Function
 
     Public Async Function TuitionApplicantLookupByActivityRateAsync(ByVal ActivityRate As Guid) As Task(Of ServerLKModelListReplyContext(Of LKTuitionApplicantModel))
         Dim TableName As String = If(UseMasterDatabase, "tblTuitionApplicantMaster", "tblTuitionApplicant")
-        Dim locrepl = Await TuitionApplicantLookupAsync(String.Format("{0}.ActivityRate = '{1}'", TableName, ActivityRate))
-        Return locrepl
+        Return Await TuitionApplicantLookupAsync(String.Format("{0}.ActivityRate = '{1}'", TableName, ActivityRate))
     End Function
 
     Public Async Function TuitionApplicantLookupByBookerAsync(ByVal Booker As Guid) As Task(Of ServerLKModelListReplyContext(Of LKTuitionApplicantModel))
         Dim TableName As String = If(UseMasterDatabase, "tblTuitionApplicantMaster", "tblTuitionApplicant")
-        Dim locrepl = Await TuitionApplicantLookupAsync(String.Format("{0}.Booker = '{1}'", TableName, Booker))
-        Return locrepl
+        Return Await TuitionApplicantLookupAsync(String.Format("{0}.Booker = '{1}'", TableName, Booker))
     End Function
 
     Public Async Function TuitionApplicantLookupByBursary1Async(ByVal Bursary1 As Guid) As Task(Of ServerLKModelListReplyContext(Of LKTuitionApplicantModel))
         Dim TableName As String = If(UseMasterDatabase, "tblTuitionApplicantMaster", "tblTuitionApplicant")
-        Dim locrepl = Await TuitionApplicantLookupAsync(String.Format("{0}.Bursary1 = '{1}'", TableName, Bursary1))
-        Return locrepl
+        Return Await TuitionApplicantLookupAsync(String.Format("{0}.Bursary1 = '{1}'", TableName, Bursary1))
     End Function
 
 #End Region

@@ -133,8 +133,7 @@ Partial Public Class TuitionApplicantProxy
 
 		' ConfigureAwait(False) means the rest of this method does not resume on the caller's
 		' context.
-		Dim model = Await GetModelListAsync(Of TuitionApplicant_DiarisePupilModel)("TuitionApplicant/DiarisePupil", urlArguments).ConfigureAwait(False)
-		Return model
+		Return Await GetModelListAsync(Of TuitionApplicant_DiarisePupilModel)("TuitionApplicant/DiarisePupil", urlArguments).ConfigureAwait(False)
 	End Function
 
 #Region "Custom Above"
@@ -144,29 +143,25 @@ Partial Public Class TuitionApplicantProxy
 		Dim tableName = If(UseMasterDatabase, "tblTuitionApplicantMaster", "tblTuitionApplicant")
 		' Filters are qualified with tblTuitionApplicantMaster when UseMasterDatabase is set; the
 		' waiting lookups below do the same.
-		Dim result = Await TuitionApplicantLookupAsync(String.Format(tableName & ".ActivityPlan = '{0}' And " & tableName & ".AcademicYear = '{1}'", ActivityPlan, AcademicYear))
-		Return result
+		Return Await TuitionApplicantLookupAsync(String.Format(tableName & ".ActivityPlan = '{0}' And " & tableName & ".AcademicYear = '{1}'", ActivityPlan, AcademicYear))
 	End Function
 
 	Public Async Function TuitionApplicantLookupWaitingByVenueContactIDAsync(ByVal VenueContactID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKTuitionApplicantModel))
 		' Only applicants with status W, Q, L or T count as waiting here.
 		Dim tableName = If(UseMasterDatabase, "tblTuitionApplicantMaster", "tblTuitionApplicant")
-		Dim result = Await TuitionApplicantLookupAsync(String.Format(tableName & ".VenueContactID = '{0}' and " & tableName & ".Status in ('W','Q','L','T')", VenueContactID))
-		Return result
+		Return Await TuitionApplicantLookupAsync(String.Format(tableName & ".VenueContactID = '{0}' and " & tableName & ".Status in ('W','Q','L','T')", VenueContactID))
 	End Function
 
 	Public Async Function TuitionApplicantLookupWaitingByTeacherIDAsync(ByVal TeacherID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKTuitionApplicantModel))
 		Dim tableName = If(UseMasterDatabase, "tblTuitionApplicantMaster", "tblTuitionApplicant")
-		Dim result = Await TuitionApplicantLookupAsync(String.Format(tableName & ".TeacherID = '{0}' and " & tableName & ".Status in ('W','Q','L','T')", TeacherID))
-		Return result
+		Return Await TuitionApplicantLookupAsync(String.Format(tableName & ".TeacherID = '{0}' and " & tableName & ".Status in ('W','Q','L','T')", TeacherID))
 	End Function
 
 	Public Async Function SelectInForceTeachersByPupilAsync(ByVal PupilID As Guid, ByVal AcademicYear As Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicant_SelectInForceTeachersByPupilModel))
 		' A Guid needs no URL escaping here either.
 		Dim urlArguments = $"PupilID={PupilID}&AcademicYear={AcademicYear}"
 
-		Dim model = Await GetModelListAsync(Of TuitionApplicant_SelectInForceTeachersByPupilModel)("TuitionApplicant/SelectInForceTeachersByPupil", urlArguments).ConfigureAwait(False)
-		Return model
+		Return Await GetModelListAsync(Of TuitionApplicant_SelectInForceTeachersByPupilModel)("TuitionApplicant/SelectInForceTeachersByPupil", urlArguments).ConfigureAwait(False)
 	End Function
 
 End Class

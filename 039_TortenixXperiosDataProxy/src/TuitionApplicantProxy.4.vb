@@ -13,8 +13,7 @@ Partial Public Class TuitionApplicantProxy
         ' ConfigureAwait(False) lets the rest of this method run without the caller's
         ' synchronization context. This avoids a deadlock if a UI caller blocks on the returned
         ' task.
-        Dim ReturnValue = Await Me.GetModelListAsync(Of TuitionApplicant_SelectManagerByTuitionApplicationModel)("TuitionApplicant/SelectManagerByTuitionApplication", Params).ConfigureAwait(False)
-        Return ReturnValue
+        Return Await Me.GetModelListAsync(Of TuitionApplicant_SelectManagerByTuitionApplicationModel)("TuitionApplicant/SelectManagerByTuitionApplication", Params).ConfigureAwait(False)
     End Function
 
 
@@ -22,29 +21,25 @@ Partial Public Class TuitionApplicantProxy
         ' The keys are joined with "&" in this order. A new parameter needs its own key and
         ' placeholder index.
         Dim Params = String.Format("PupilID={0}&TuitionApplicant={1}&AcademicYear={2}", PupilID, TuitionApplicant, AcademicYear)
-        Dim ReturnValue = Await Me.GetModelListAsync(Of TuitionApplicant_SelectPupilActivityModel)("TuitionApplicant/SelectPupilActivity", Params).ConfigureAwait(False)
-        Return ReturnValue
+        Return Await Me.GetModelListAsync(Of TuitionApplicant_SelectPupilActivityModel)("TuitionApplicant/SelectPupilActivity", Params).ConfigureAwait(False)
     End Function
 
 
     Public Async Function SelectPupilProgressionSummaryAsync(TuitionApplicant As Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicant_SelectPupilProgressionSummaryModel))
         Dim Params = String.Format("TuitionApplicant={0}", TuitionApplicant)
-        Dim ReturnValue = Await Me.GetModelListAsync(Of TuitionApplicant_SelectPupilProgressionSummaryModel)("TuitionApplicant/SelectPupilProgressionSummary", Params).ConfigureAwait(False)
-        Return ReturnValue
+        Return Await Me.GetModelListAsync(Of TuitionApplicant_SelectPupilProgressionSummaryModel)("TuitionApplicant/SelectPupilProgressionSummary", Params).ConfigureAwait(False)
     End Function
 
 
     Public Async Function SelectPupilsByActivityPlanYearAsync(ActivityPlanYear As Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicant_SelectPupilsByActivityPlanYearModel))
         Dim Params = String.Format("ActivityPlanYear={0}", ActivityPlanYear)
-        Dim ReturnValue = Await Me.GetModelListAsync(Of TuitionApplicant_SelectPupilsByActivityPlanYearModel)("TuitionApplicant/SelectPupilsByActivityPlanYear", Params).ConfigureAwait(False)
-        Return ReturnValue
+        Return Await Me.GetModelListAsync(Of TuitionApplicant_SelectPupilsByActivityPlanYearModel)("TuitionApplicant/SelectPupilsByActivityPlanYear", Params).ConfigureAwait(False)
     End Function
 
 
     Public Async Function SelectPupilSummaryAsync(TuitionApplicant As Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicant_SelectPupilSummaryModel))
         Dim Params = String.Format("TuitionApplicant={0}", TuitionApplicant)
-        Dim ReturnValue = Await Me.GetModelListAsync(Of TuitionApplicant_SelectPupilSummaryModel)("TuitionApplicant/SelectPupilSummary", Params).ConfigureAwait(False)
-        Return ReturnValue
+        Return Await Me.GetModelListAsync(Of TuitionApplicant_SelectPupilSummaryModel)("TuitionApplicant/SelectPupilSummary", Params).ConfigureAwait(False)
     End Function
 
 
@@ -53,8 +48,7 @@ Partial Public Class TuitionApplicantProxy
     ''' </summary>
     Public Async Function SelectSchoolBilledPupilsByActivityPlanYearAsync(ActivityPlanYear As Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearModel))
         Dim Params = String.Format("ActivityPlanYear={0}", ActivityPlanYear)
-        Dim ReturnValue = Await Me.GetModelListAsync(Of TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearModel)("TuitionApplicant/SelectSchoolBilledPupilsByActivityPlanYear", Params).ConfigureAwait(False)
-        Return ReturnValue
+        Return Await Me.GetModelListAsync(Of TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearModel)("TuitionApplicant/SelectSchoolBilledPupilsByActivityPlanYear", Params).ConfigureAwait(False)
     End Function
 
 End Class

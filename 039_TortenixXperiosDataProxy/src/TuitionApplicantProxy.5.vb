@@ -40,8 +40,7 @@ Partial Public Class TuitionApplicantProxy
 
 
     Dim QueryString As String = String.Format("")
-    Dim retModel As ServerModelListReplyContext(Of TuitionApplicant_SelectValidationListModel) = Await GetModelListAsync(Of TuitionApplicant_SelectValidationListModel)("TuitionApplicant/SelectValidationList", QueryString).ConfigureAwait(False)
-    Return retModel
+    Return Await GetModelListAsync(Of TuitionApplicant_SelectValidationListModel)("TuitionApplicant/SelectValidationList", QueryString).ConfigureAwait(False)
   End Function
 
   ''' <summary>

@@ -18,32 +18,28 @@ Partial Public Class TuitionInviteProxy
         Dim args As String = $"Subject={Subject}"
         ' Because of ConfigureAwait(False), the code after Await may run on a different thread
         ' than the caller's.
-        Dim reply As ServerModelListReplyContext(Of TuitionInviteModel) = Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListBySubject", args).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListBySubject", args).ConfigureAwait(False)
     End Function
     ''' <summary>
     ''' (异步)通过所属学费补贴主键索引模型列表
     ''' </summary>
     Public Async Function GetTuitionInviteModelListByTuitionSubsidyAsync(TuitionSubsidy As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
         Dim args As String = $"TuitionSubsidy={TuitionSubsidy}"
-        Dim reply As ServerModelListReplyContext(Of TuitionInviteModel) = Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByTuitionSubsidy", args).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByTuitionSubsidy", args).ConfigureAwait(False)
     End Function
     ''' <summary>
     ''' (异步)通过所属聘用补贴主键索引模型列表
     ''' </summary>
     Public Async Function GetTuitionInviteModelListByHireSubsidyAsync(HireSubsidy As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
         Dim args As String = $"HireSubsidy={HireSubsidy}"
-        Dim reply As ServerModelListReplyContext(Of TuitionInviteModel) = Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByHireSubsidy", args).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByHireSubsidy", args).ConfigureAwait(False)
     End Function
     ''' <summary>
     ''' (异步)通过所属学费申请主键索引模型列表
     ''' </summary>
     Public Async Function GetTuitionInviteModelListByTuitionApplicantAsync(TuitionApplicant As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
         Dim args As String = $"TuitionApplicant={TuitionApplicant}"
-        Dim reply As ServerModelListReplyContext(Of TuitionInviteModel) = Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByTuitionApplicant", args).ConfigureAwait(False)
-        Return reply
+        Return Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByTuitionApplicant", args).ConfigureAwait(False)
     End Function
 #End Region
 

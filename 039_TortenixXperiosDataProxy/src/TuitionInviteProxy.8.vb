@@ -14,29 +14,25 @@ Partial Public Class TuitionInviteProxy
         ' three methods use the same shape, so keep any format change in step across all four.
         Dim ParamString As String = $"ActivityPlanYear={ActivityPlanYear}"
         ' ConfigureAwait(False) lets the rest run without returning to the caller's context.
-        Dim Reply As ServerModelListReplyContext(Of TuitionInviteModel) = Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByActivityPlanYear", ParamString).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByActivityPlanYear", ParamString).ConfigureAwait(False)
     End Function
 
 
     Public Async Function GetTuitionInviteModelListByTuitionActivityRateAsync(TuitionActivityRate As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
         Dim ParamString As String = $"TuitionActivityRate={TuitionActivityRate}"
-        Dim Reply As ServerModelListReplyContext(Of TuitionInviteModel) = Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByTuitionActivityRate", ParamString).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByTuitionActivityRate", ParamString).ConfigureAwait(False)
     End Function
 
 
     Public Async Function GetTuitionInviteModelListByHireActivityRateAsync(HireActivityRate As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
         Dim ParamString As String = $"HireActivityRate={HireActivityRate}"
-        Dim Reply As ServerModelListReplyContext(Of TuitionInviteModel) = Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByHireActivityRate", ParamString).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByHireActivityRate", ParamString).ConfigureAwait(False)
     End Function
 
 
     Public Async Function GetTuitionInviteModelListByDebtorAsync(Debtor As Guid) As Task(Of ServerModelListReplyContext(Of TuitionInviteModel))
         Dim ParamString As String = $"Debtor={Debtor}"
-        Dim Reply As ServerModelListReplyContext(Of TuitionInviteModel) = Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByDebtor", ParamString).ConfigureAwait(False)
-        Return Reply
+        Return Await GetModelListAsync(Of TuitionInviteModel)("TuitionInvite/GetTuitionInviteModelListByDebtor", ParamString).ConfigureAwait(False)
     End Function
 
 End Class

@@ -712,8 +712,7 @@ Partial Public Class UserGroupRightProxy : Inherits TortenixBaseProxy
     Public Async Function GetUserGroupRightToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of UserGroupRightModel))
 
         'Initialise
-        Dim slkReturn = Await Me.GetToSyncAsync(Of UserGroupRightModel)("UserGroupRight", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return slkReturn
+        Return Await Me.GetToSyncAsync(Of UserGroupRightModel)("UserGroupRight", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
 
     End Function
 

@@ -139,8 +139,7 @@ Public Class UserRightProxy
     Public Async Function GetUserRightToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of UserRightModel))
 
         ' Offset and Take page through the records changed since LastSyncDateTime.
-        Dim SRC As ServerLKModelListReplyContext(Of UserRightModel) = Await MyBase.GetToSyncAsync(Of UserRightModel)("UserRight", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return SRC
+        Return Await MyBase.GetToSyncAsync(Of UserRightModel)("UserRight", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateUserRightToSyncAsync(RecordInSync As Boolean, UserRightModel As UserRightModel) As Task(Of ServerReplyContext)

@@ -113,8 +113,7 @@ Public Class VATCodeProxy
     Public Function LookupSQL() As String
         Dim LocalTable As String = "tblVATCode"
         If Me.UseMasterDatabase Then LocalTable += "Master"
-        Dim sql As String = "Select * from " & LocalTable & ""
-        Return sql
+        Return "Select * from " & LocalTable & ""
     End Function
 
     Public Async Function UpdateVATCodeListToSyncAsync(RecordInSync As Boolean, VATCodeModels As List(Of VATCodeModel)) As Task(Of ServerReplyContext)
@@ -464,8 +463,7 @@ Public Class VATCodeProxy
     Public Async Function UpdateVATCodeToSyncAsync(RecordInSync As Boolean, VATCodeModel As VATCodeModel) As Task(Of ServerReplyContext)
         ' This runs the list upsert with one model, so it uses the same insert-or-update and
         ' timestamp rules.
-        Dim ReplyObj = Await UpdateVATCodeListToSyncAsync(RecordInSync, New List(Of VATCodeModel) From {VATCodeModel})
-        Return ReplyObj
+        Return Await UpdateVATCodeListToSyncAsync(RecordInSync, New List(Of VATCodeModel) From {VATCodeModel})
     End Function
 
 #End Region

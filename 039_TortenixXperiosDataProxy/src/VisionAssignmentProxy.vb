@@ -113,58 +113,49 @@ Public Class VisionAssignmentProxy
         Dim tableName = "tblVisionAssignment"
         If Me.UseMasterDatabase = True Then tableName = tableName & "Master"
 
-        Dim retVal = "Select * from " & tableName & ""
-        Return retVal
+        Return "Select * from " & tableName & ""
     End Function
 #End Region
 
 #Region "Parameterised Calls"
     Public Async Function Select_VisionAssignmentByIdAsync(ByVal VisionAssignment As Guid) As Task(Of ServerModelListReplyContext(Of VisionAssignment_Select_VisionAssignmentByIdModel))
         Dim predicate = $"VisionAssignment={VisionAssignment}"
-        Dim src = Await GetModelListAsync(Of VisionAssignment_Select_VisionAssignmentByIdModel)("VisionAssignment/Select_VisionAssignmentById", predicate).ConfigureAwait(False)
-        Return src
+        Return Await GetModelListAsync(Of VisionAssignment_Select_VisionAssignmentByIdModel)("VisionAssignment/Select_VisionAssignmentById", predicate).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionAssignmentModelListByTeacherIDAsync(ByVal TeacherID As Guid, ByVal VisionAssignmentDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
         Dim predicate = $"TeacherID={TeacherID}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}"
-        Dim src = Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByTeacherID", predicate).ConfigureAwait(False)
-        Return src
+        Return Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByTeacherID", predicate).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionAssignmentModelListByModeratorAsync(ByVal Moderator As Guid, ByVal VisionAssignmentDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
         Dim predicate = $"Moderator={Moderator}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}"
-        Dim src = Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByModerator", predicate).ConfigureAwait(False)
-        Return src
+        Return Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByModerator", predicate).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionAssignmentModelListByPartnerAsync(ByVal Partner As Guid, ByVal VisionAssignmentDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
         Dim predicate = $"Partner={Partner}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}"
-        Dim src = Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByPartner", predicate).ConfigureAwait(False)
-        Return src
+        Return Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByPartner", predicate).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionAssignmentModelListByVisionPeriodAsync(ByVal VisionPeriod As Guid, ByVal VisionAssignmentDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
         Dim predicate = $"VisionPeriod={VisionPeriod}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}"
-        Dim src = Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByVisionPeriod", predicate).ConfigureAwait(False)
-        Return src
+        Return Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByVisionPeriod", predicate).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionAssignmentModelListByVisionWorkflowAsync(ByVal VisionWorkflow As Guid, ByVal VisionAssignmentDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
         Dim predicate = $"VisionWorkflow={VisionWorkflow}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}"
-        Dim src = Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByVisionWorkflow", predicate).ConfigureAwait(False)
-        Return src
+        Return Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByVisionWorkflow", predicate).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionAssignmentModelListByVisionPeriodVisionWorkflowAsync(ByVal VisionPeriod As Guid, ByVal VisionWorkflow As Guid, ByVal VisionAssignmentDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
         Dim predicate = $"VisionPeriod={VisionPeriod}&VisionWorkflow={VisionWorkflow}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}"
-        Dim src = Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByVisionPeriodVisionWorkflow", predicate).ConfigureAwait(False)
-        Return src
+        Return Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByVisionPeriodVisionWorkflow", predicate).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionAssignmentModelListByVisionPeriodTeacherIDAsync(ByVal VisionPeriod As Guid, ByVal TeacherID As Guid, ByVal VisionAssignmentDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
         Dim predicate = $"VisionPeriod={VisionPeriod}&TeacherID={TeacherID}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}"
-        Dim src = Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByVisionPeriodTeacherID", predicate).ConfigureAwait(False)
-        Return src
+        Return Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByVisionPeriodTeacherID", predicate).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -172,8 +163,7 @@ Public Class VisionAssignmentProxy
     ''' </summary>
     Public Async Function GetVisionAssignmentModelListByVisionPeriodPartnerAsync(ByVal VisionPeriod As Guid, ByVal Partner? As Guid, ByVal VisionAssignmentDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
         Dim predicate = $"VisionPeriod={VisionPeriod}&Partner={Partner}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}"
-        Dim src = Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByVisionPeriodPartner", predicate).ConfigureAwait(False)
-        Return src
+        Return Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByVisionPeriodPartner", predicate).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -182,8 +172,7 @@ Public Class VisionAssignmentProxy
     ''' </summary>
     Public Async Function GetVisionAssignmentModelListByVisionPeriodModeratorAsync(ByVal VisionPeriod As Guid, ByVal Moderator? As Guid, ByVal VisionAssignmentDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
         Dim predicate = $"VisionPeriod={VisionPeriod}&Moderator={Moderator}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}"
-        Dim src = Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByVisionPeriodModerator", predicate).ConfigureAwait(False)
-        Return src
+        Return Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelListByVisionPeriodModerator", predicate).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateVisionAssignmentModelAsync(ByVal VisionAssignmentModel As VisionAssignmentModel) As Task(Of ServerReplyContext)
@@ -198,8 +187,7 @@ Public Class VisionAssignmentProxy
 
     Public Async Function Select_VisionAssignmentByModeratorAsync(ByVal Moderator As Guid, ByVal VisionPeriod As Guid) As Task(Of ServerModelListReplyContext(Of VisionAssignment_Select_VisionAssignmentByModeratorModel))
         Dim predicate = $"Moderator={Moderator}&VisionPeriod={VisionPeriod}"
-        Dim src = Await GetModelListAsync(Of VisionAssignment_Select_VisionAssignmentByModeratorModel)("VisionAssignment/Select_VisionAssignmentByModerator", predicate).ConfigureAwait(False)
-        Return src
+        Return Await GetModelListAsync(Of VisionAssignment_Select_VisionAssignmentByModeratorModel)("VisionAssignment/Select_VisionAssignmentByModerator", predicate).ConfigureAwait(False)
     End Function
 
 #End Region
@@ -543,76 +531,62 @@ Public Class VisionAssignmentProxy
     End Function
     Public Async Function VisionAssignmentLookupByTeacherIDAsync(ByVal TeacherID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKVisionAssignmentModel))
         Dim tableName = If(UseMasterDatabase, "tblVisionAssignmentMaster", "tblVisionAssignment")
-        Dim src = Await VisionAssignmentLookupAsync($"{tableName}.TeacherID = '{TeacherID}'")
-        Return src
+        Return Await VisionAssignmentLookupAsync($"{tableName}.TeacherID = '{TeacherID}'")
     End Function
     Public Async Function Select_VisionAssignmentByPartnerAsync(ByVal Partner As Guid, ByVal VisionPeriod As Guid) As Task(Of ServerModelListReplyContext(Of VisionAssignment_Select_VisionAssignmentByPartnerModel))
         Dim predicate = $"Partner={Partner}&VisionPeriod={VisionPeriod}"
-        Dim src = Await GetModelListAsync(Of VisionAssignment_Select_VisionAssignmentByPartnerModel)("VisionAssignment/Select_VisionAssignmentByPartner", predicate).ConfigureAwait(False)
-        Return src
+        Return Await GetModelListAsync(Of VisionAssignment_Select_VisionAssignmentByPartnerModel)("VisionAssignment/Select_VisionAssignmentByPartner", predicate).ConfigureAwait(False)
     End Function
     Public Async Function VisionAssignmentLookupByModeratorAsync(ByVal Moderator As Guid) As Task(Of ServerLKModelListReplyContext(Of LKVisionAssignmentModel))
         Dim tableName = If(UseMasterDatabase, "tblVisionAssignmentMaster", "tblVisionAssignment")
-        Dim src = Await VisionAssignmentLookupAsync($"{tableName}.Moderator = '{Moderator}'")
-        Return src
+        Return Await VisionAssignmentLookupAsync($"{tableName}.Moderator = '{Moderator}'")
     End Function
     Public Async Function VisionAssignmentLookupByPartnerAsync(ByVal Partner As Guid) As Task(Of ServerLKModelListReplyContext(Of LKVisionAssignmentModel))
         Dim tableName = If(UseMasterDatabase, "tblVisionAssignmentMaster", "tblVisionAssignment")
-        Dim src = Await VisionAssignmentLookupAsync($"{tableName}.Partner = '{Partner}'")
-        Return src
+        Return Await VisionAssignmentLookupAsync($"{tableName}.Partner = '{Partner}'")
     End Function
     Public Async Function VisionAssignmentLookupByVisionPeriodAsync(ByVal VisionPeriod As Guid) As Task(Of ServerLKModelListReplyContext(Of LKVisionAssignmentModel))
         Dim tableName = If(UseMasterDatabase, "tblVisionAssignmentMaster", "tblVisionAssignment")
-        Dim src = Await VisionAssignmentLookupAsync($"{tableName}.VisionPeriod = '{VisionPeriod}'")
-        Return src
+        Return Await VisionAssignmentLookupAsync($"{tableName}.VisionPeriod = '{VisionPeriod}'")
     End Function
     Public Async Function VisionAssignmentLookupByVisionWorkflowAsync(ByVal VisionWorkflow As Guid) As Task(Of ServerLKModelListReplyContext(Of LKVisionAssignmentModel))
         Dim tableName = If(UseMasterDatabase, "tblVisionAssignmentMaster", "tblVisionAssignment")
-        Dim src = Await VisionAssignmentLookupAsync($"{tableName}.VisionWorkflow = '{VisionWorkflow}'")
-        Return src
+        Return Await VisionAssignmentLookupAsync($"{tableName}.VisionWorkflow = '{VisionWorkflow}'")
     End Function
     Public Async Function VisionAssignmentLookupByVisionPeriodVisionWorkflowAsync(ByVal VisionPeriod As Guid, ByVal VisionWorkflow As Guid) As Task(Of ServerLKModelListReplyContext(Of LKVisionAssignmentModel))
         Dim tableName = If(UseMasterDatabase, "tblVisionAssignmentMaster", "tblVisionAssignment")
-        Dim src = Await VisionAssignmentLookupAsync($"{tableName}.VisionPeriod = '{VisionPeriod}' And {tableName}.VisionWorkflow = '{VisionWorkflow}'")
-        Return src
+        Return Await VisionAssignmentLookupAsync($"{tableName}.VisionPeriod = '{VisionPeriod}' And {tableName}.VisionWorkflow = '{VisionWorkflow}'")
     End Function
     Public Async Function VisionAssignmentLookupByVisionPeriodTeacherIDAsync(ByVal VisionPeriod As Guid, ByVal TeacherID As Guid) As Task(Of ServerLKModelListReplyContext(Of LKVisionAssignmentModel))
         Dim tableName = If(UseMasterDatabase, "tblVisionAssignmentMaster", "tblVisionAssignment")
-        Dim src = Await VisionAssignmentLookupAsync($"{tableName}.VisionPeriod = '{VisionPeriod}' And {tableName}.TeacherID = '{TeacherID}'")
-        Return src
+        Return Await VisionAssignmentLookupAsync($"{tableName}.VisionPeriod = '{VisionPeriod}' And {tableName}.TeacherID = '{TeacherID}'")
     End Function
     Public Async Function VisionAssignmentLookupByVisionPeriodPartnerAsync(ByVal VisionPeriod As Guid, ByVal Partner As Guid) As Task(Of ServerLKModelListReplyContext(Of LKVisionAssignmentModel))
         Dim tableName = If(UseMasterDatabase, "tblVisionAssignmentMaster", "tblVisionAssignment")
-        Dim src = Await VisionAssignmentLookupAsync($"{tableName}.VisionPeriod = '{VisionPeriod}' And {tableName}.Partner = '{Partner}'")
-        Return src
+        Return Await VisionAssignmentLookupAsync($"{tableName}.VisionPeriod = '{VisionPeriod}' And {tableName}.Partner = '{Partner}'")
     End Function
     Public Async Function VisionAssignmentLookupByVisionPeriodModeratorAsync(ByVal VisionPeriod As Guid, ByVal Moderator As Guid) As Task(Of ServerLKModelListReplyContext(Of LKVisionAssignmentModel))
         Dim tableName = If(UseMasterDatabase, "tblVisionAssignmentMaster", "tblVisionAssignment")
-        Dim src = Await VisionAssignmentLookupAsync($"{tableName}.VisionPeriod = '{VisionPeriod}' And {tableName}.Moderator = '{Moderator}'")
-        Return src
+        Return Await VisionAssignmentLookupAsync($"{tableName}.VisionPeriod = '{VisionPeriod}' And {tableName}.Moderator = '{Moderator}'")
     End Function
     Public Async Function Select_VisionAssignmentByPeriodVisionWorkflowAsync(ByVal VisionPeriod As Guid, ByVal VisionWorkflow As Guid) As Task(Of ServerModelListReplyContext(Of VisionAssignment_Select_VisionAssignmentByPeriodVisionWorkflowModel))
         Dim predicate = $"VisionPeriod={VisionPeriod}&VisionWorkflow={VisionWorkflow}"
-        Dim src = Await GetModelListAsync(Of VisionAssignment_Select_VisionAssignmentByPeriodVisionWorkflowModel)("VisionAssignment/Select_VisionAssignmentByPeriodVisionWorkflow", predicate).ConfigureAwait(False)
-        Return src
+        Return Await GetModelListAsync(Of VisionAssignment_Select_VisionAssignmentByPeriodVisionWorkflowModel)("VisionAssignment/Select_VisionAssignmentByPeriodVisionWorkflow", predicate).ConfigureAwait(False)
     End Function
     Public Async Function Select_VisionAssignmentByTeacherAsync(ByVal TeacherID As Guid, ByVal VisionPeriod As Guid) As Task(Of ServerModelListReplyContext(Of VisionAssignment_Select_VisionAssignmentByTeacherModel))
         Dim predicate = $"TeacherID={TeacherID}&VisionPeriod={VisionPeriod}"
-        Dim src = Await GetModelListAsync(Of VisionAssignment_Select_VisionAssignmentByTeacherModel)("VisionAssignment/Select_VisionAssignmentByTeacher", predicate).ConfigureAwait(False)
-        Return src
+        Return Await GetModelListAsync(Of VisionAssignment_Select_VisionAssignmentByTeacherModel)("VisionAssignment/Select_VisionAssignmentByTeacher", predicate).ConfigureAwait(False)
     End Function
 
     'Get and Update Procedures
     Public Async Function GetVisionAssignmentModelListAsync(Optional ByVal IncludeArchive As Boolean = False, Optional ByVal Offset As Integer = 0, Optional ByVal Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of VisionAssignmentModel))
         ' IncludeArchive is sent as the text True or False.
         Dim predicate = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim src = Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelList", predicate).ConfigureAwait(False)
-        Return src
+        Return Await GetModelListAsync(Of VisionAssignmentModel)("VisionAssignment/GetVisionAssignmentModelList", predicate).ConfigureAwait(False)
     End Function
     Public Async Function GetVisionAssignmentModelAsync(ByVal VisionAssignment As Guid, ByVal VisionAssignmentDependantsMask As Integer) As Task(Of ServerModelReplyContext(Of VisionAssignmentModel))
         Dim predicate = $"VisionAssignment={VisionAssignment}&VisionAssignmentDependantsMask={VisionAssignmentDependantsMask}"
-        Dim src = Await GetModelAsync(Of VisionAssignmentModel)("VisionAssignment", predicate).ConfigureAwait(False)
-        Return src
+        Return Await GetModelAsync(Of VisionAssignmentModel)("VisionAssignment", predicate).ConfigureAwait(False)
     End Function
 #End Region
 

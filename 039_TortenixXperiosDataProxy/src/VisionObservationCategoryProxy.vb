@@ -141,8 +141,7 @@ Public Class VisionObservationCategoryProxy
     Public Async Function SelectByVisionObservationSectionAsync(VisionObservationSection As Guid, VisionObservationSectionResponse As Guid) As Task(Of ServerModelListReplyContext(Of VisionObservationCategory_SelectByVisionObservationSectionModel))
         Dim Parameters As String = $"VisionObservationSection={VisionObservationSection}&VisionObservationSectionResponse={VisionObservationSectionResponse}"
 
-        Dim Result = Await GetModelListAsync(Of VisionObservationCategory_SelectByVisionObservationSectionModel)("VisionObservationCategory/SelectByVisionObservationSection", Parameters).ConfigureAwait(False)
-        Return Result
+        Return Await GetModelListAsync(Of VisionObservationCategory_SelectByVisionObservationSectionModel)("VisionObservationCategory/SelectByVisionObservationSection", Parameters).ConfigureAwait(False)
     End Function
 
 

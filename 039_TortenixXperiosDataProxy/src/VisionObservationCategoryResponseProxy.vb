@@ -102,8 +102,7 @@ Partial Public Class VisionObservationCategoryResponseProxy
     Public Function LookupSQL() As String
         Dim TableName = "tblVisionObservationCategoryResponse"
         If Me.UseMasterDatabase = True Then TableName &= "Master"
-        Dim SQL As String = "Select * from " & TableName & ""
-        Return SQL
+        Return "Select * from " & TableName & ""
     End Function
 
 #End Region
@@ -117,8 +116,7 @@ Partial Public Class VisionObservationCategoryResponseProxy
     ''' "VisionObservationCategoryResponse".
     ''' </summary>
     Public Async Function GetVisionObservationCategoryResponseToSyncAsync(LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of VisionObservationCategoryResponseModel))
-        Dim cReply = Await GetToSyncAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return cReply
+        Return Await GetToSyncAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -469,8 +467,7 @@ Partial Public Class VisionObservationCategoryResponseProxy
 
         Dim SQLQuery As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
 
-        Dim cReply = Await GetModelListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseModelList", SQLQuery).ConfigureAwait(False)
-        Return cReply
+        Return Await GetModelListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseModelList", SQLQuery).ConfigureAwait(False)
 
     End Function
 
@@ -478,8 +475,7 @@ Partial Public Class VisionObservationCategoryResponseProxy
 
         Dim SQLQuery As String = $"VisionObservationCategoryResponse={VisionObservationCategoryResponse}"
 
-        Dim cReply = Await GetModelAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse", SQLQuery).ConfigureAwait(False)
-        Return cReply
+        Return Await GetModelAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse", SQLQuery).ConfigureAwait(False)
 
     End Function
 
@@ -487,8 +483,7 @@ Partial Public Class VisionObservationCategoryResponseProxy
 
         Dim SQLQuery As String = $"VisionObservationCategory={VisionObservationCategory}"
 
-        Dim cReply = Await GetModelListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseModelListByVisionObservationCategory", SQLQuery).ConfigureAwait(False)
-        Return cReply
+        Return Await GetModelListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseModelListByVisionObservationCategory", SQLQuery).ConfigureAwait(False)
 
     End Function
 
@@ -496,8 +491,7 @@ Partial Public Class VisionObservationCategoryResponseProxy
 
         Dim SQLQuery As String = $"VisionObservationSectionResponse={VisionObservationSectionResponse}"
 
-        Dim cReply = Await GetModelListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseModelListByVisionObservationSectionResponse", SQLQuery).ConfigureAwait(False)
-        Return cReply
+        Return Await GetModelListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseModelListByVisionObservationSectionResponse", SQLQuery).ConfigureAwait(False)
 
     End Function
 
@@ -509,8 +503,7 @@ Partial Public Class VisionObservationCategoryResponseProxy
 
         Dim SQLQuery As String = $"VisionObservationSectionResponse={VisionObservationSectionResponse}&VisionObservationCategory={VisionObservationCategory}"
 
-        Dim cReply = Await GetModelListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseModelListByVisionObservationSectionResponseVisionObservationCategory", SQLQuery).ConfigureAwait(False)
-        Return cReply
+        Return Await GetModelListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseModelListByVisionObservationSectionResponseVisionObservationCategory", SQLQuery).ConfigureAwait(False)
 
     End Function
 

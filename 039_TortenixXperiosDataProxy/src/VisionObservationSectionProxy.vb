@@ -118,8 +118,7 @@ Public Class VisionObservationSectionProxy
         End If
         ' No filter or ordering is applied here. Callers append the where clause and the sort
         ' order.
-        Dim SQL As String = $"Select * from {msc}"
-        Return SQL
+        Return $"Select * from {msc}"
     End Function
     ''' <summary>
     ''' Wraps the single model in a list so that it follows the same upsert and transaction
@@ -392,8 +391,7 @@ Public Class VisionObservationSectionProxy
         Dim msc As String = If(UseMasterDatabase, "tblVisionObservationSectionMaster", "tblVisionObservationSection")
         ' Results are filtered to sections of one observation and use the default lookup sort
         ' unless an order is configured.
-        Dim lkrc = Await VisionObservationSectionLookupAsync(String.Format("{0}.VisionObservation = '{1}'", msc, VisionObservation))
-        Return lkrc
+        Return Await VisionObservationSectionLookupAsync(String.Format("{0}.VisionObservation = '{1}'", msc, VisionObservation))
     End Function
     ''' <summary>
     ''' Paging is passed to the server. The defaults request the first 10000 records, and
@@ -401,19 +399,16 @@ Public Class VisionObservationSectionProxy
     ''' </summary>
     Public Async Function GetVisionObservationSectionModelListAsync(Optional ByVal IncludeArchive As Boolean = False, Optional ByVal Offset As Integer = 0, Optional ByVal Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of VisionObservationSectionModel))
         Dim parm As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim rc = Await GetModelListAsync(Of VisionObservationSectionModel)("VisionObservationSection/GetVisionObservationSectionModelList", parm).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of VisionObservationSectionModel)("VisionObservationSection/GetVisionObservationSectionModelList", parm).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionObservationSectionModelAsync(ByVal VisionObservationSection As Guid) As Task(Of ServerModelReplyContext(Of VisionObservationSectionModel))
         Dim parm As String = $"VisionObservationSection={VisionObservationSection}"
-        Dim rc = Await GetModelAsync(Of VisionObservationSectionModel)("VisionObservationSection", parm).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelAsync(Of VisionObservationSectionModel)("VisionObservationSection", parm).ConfigureAwait(False)
     End Function
     Public Async Function GetVisionObservationSectionModelListByVisionObservationAsync(ByVal VisionObservation As Guid) As Task(Of ServerModelListReplyContext(Of VisionObservationSectionModel))
         Dim parm As String = $"VisionObservation={VisionObservation}"
-        Dim rc = Await GetModelListAsync(Of VisionObservationSectionModel)("VisionObservationSection/GetVisionObservationSectionModelListByVisionObservation", parm).ConfigureAwait(False)
-        Return rc
+        Return Await GetModelListAsync(Of VisionObservationSectionModel)("VisionObservationSection/GetVisionObservationSectionModelListByVisionObservation", parm).ConfigureAwait(False)
     End Function
     Public Async Function UpdateVisionObservationSectionModelAsync(ByVal VisionObservationSectionModel As VisionObservationSectionModel) As Task(Of ServerReplyContext)
         Dim rc = Await UpdateModelAsync(Of VisionObservationSectionModel)("VisionObservationSection", VisionObservationSectionModel).ConfigureAwait(False)
@@ -451,8 +446,7 @@ Public Class VisionObservationSectionProxy
     ''' and Take, for the given customer, owner and split mode.
     ''' </summary>
     Public Async Function GetVisionObservationSectionToSyncAsync(ByVal LastSyncDateTime As DateTime, ByVal Offset As Integer, ByVal Take As Integer, ByVal CustomerID As Guid, ByVal Owner As Guid, ByVal SyncSplitMode As SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of VisionObservationSectionModel))
-        Dim rc = Await GetToSyncAsync(Of VisionObservationSectionModel)("VisionObservationSection", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return rc
+        Return Await GetToSyncAsync(Of VisionObservationSectionModel)("VisionObservationSection", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
 

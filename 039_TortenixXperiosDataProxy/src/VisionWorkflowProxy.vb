@@ -319,8 +319,7 @@ Public Class VisionWorkflowProxy
 	Public Async Function GetVisionWorkflowModelListAsync(Optional IncludeArchive As Boolean = False, Optional Offset As Integer = 0, Optional Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of VisionWorkflowModel))
 		' Take defaults to 10000 rows; use Offset to page past that.
 		Dim pString = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-		Dim response = Await GetModelListAsync(Of VisionWorkflowModel)("VisionWorkflow/GetVisionWorkflowModelList", pString).ConfigureAwait(False)
-		Return response
+		Return Await GetModelListAsync(Of VisionWorkflowModel)("VisionWorkflow/GetVisionWorkflowModelList", pString).ConfigureAwait(False)
 	End Function
 	''' <summary>
 	''' Get Model from Server
@@ -328,8 +327,7 @@ Public Class VisionWorkflowProxy
 	''' <param name="VisionWorkflow"></param>
 	Public Async Function GetVisionWorkflowModelAsync(VisionWorkflow As Guid, VisionWorkflowDependantsMask As Integer) As Task(Of ServerModelReplyContext(Of VisionWorkflowModel))
 		Dim pString = $"VisionWorkflow={VisionWorkflow}&VisionWorkflowDependantsMask={VisionWorkflowDependantsMask}"
-		Dim response = Await GetModelAsync(Of VisionWorkflowModel)("VisionWorkflow", pString).ConfigureAwait(False)
-		Return response
+		Return Await GetModelAsync(Of VisionWorkflowModel)("VisionWorkflow", pString).ConfigureAwait(False)
 	End Function
 	''' <summary>
 	''' Update Model on Server
@@ -371,16 +369,14 @@ Public Class VisionWorkflowProxy
 	''' <param name="SyncSplitMode"></param>
 	''' <returns></returns>
 	Public Async Function GetVisionWorkflowToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of VisionWorkflowModel))
-		Dim response = Await GetToSyncAsync(Of VisionWorkflowModel)("VisionWorkflow", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-		Return response
+		Return Await GetToSyncAsync(Of VisionWorkflowModel)("VisionWorkflow", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
 	End Function
 	''' <summary>
 	''' Update Model in Sync on Server
 	''' </summary>
 	''' <param name="VisionWorkflowModel"></param>
 	Public Async Function UpdateVisionWorkflowToSyncAsync(RecordInSync As Boolean, VisionWorkflowModel As VisionWorkflowModel) As Threading.Tasks.Task(Of ServerReplyContext)
-		Dim response = Await UpdateVisionWorkflowListToSyncAsync(RecordInSync, New List(Of VisionWorkflowModel) From {VisionWorkflowModel})
-		Return response
+		Return Await UpdateVisionWorkflowListToSyncAsync(RecordInSync, New List(Of VisionWorkflowModel) From {VisionWorkflowModel})
 	End Function
 #End Region
 

@@ -198,8 +198,7 @@ Partial Public Class WorkingTimeProxy
     ''' and the same sync stamping rules.
     ''' </summary>
     Public Async Function UpdateWorkingTimeToSyncAsync(RecordInSync As Boolean, WorkingTimeModel As WorkingTimeModel) As Task(Of ServerReplyContext)
-        Dim sr As ServerReplyContext = Await UpdateWorkingTimeListToSyncAsync(RecordInSync, New List(Of WorkingTimeModel) From {WorkingTimeModel})
-        Return sr
+        Return Await UpdateWorkingTimeListToSyncAsync(RecordInSync, New List(Of WorkingTimeModel) From {WorkingTimeModel})
     End Function
 
     Public Async Function UpdateWorkingTimeListToSyncAsync(RecordInSync As Boolean, WorkingTimeModels As List(Of WorkingTimeModel)) As Task(Of ServerReplyContext)
@@ -696,21 +695,18 @@ Partial Public Class WorkingTimeProxy
         ' Booleans format as True or False in the query string. Take defaults to 10000 records per
         ' call, and Offset lets a caller page past that.
         Dim dtParams As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim SR As ServerModelListReplyContext(Of WorkingTimeModel) = Await GetModelListAsync(Of WorkingTimeModel)("WorkingTime/GetWorkingTimeModelList", dtParams).ConfigureAwait(False)
-        Return SR
+        Return Await GetModelListAsync(Of WorkingTimeModel)("WorkingTime/GetWorkingTimeModelList", dtParams).ConfigureAwait(False)
     End Function
 
     Public Async Function GetWorkingTimeModelAsync(WorkingTime As Guid) As Task(Of ServerModelReplyContext(Of WorkingTimeModel))
         Dim dtParams As String = $"WorkingTime={WorkingTime}"
-        Dim SR As ServerModelReplyContext(Of WorkingTimeModel) = Await GetModelAsync(Of WorkingTimeModel)("WorkingTime", dtParams).ConfigureAwait(False)
-        Return SR
+        Return Await GetModelAsync(Of WorkingTimeModel)("WorkingTime", dtParams).ConfigureAwait(False)
     End Function
 
     Public Async Function GetWorkingTimeModelListByContactIDAsync(ContactID As Guid) As Task(Of ServerModelListReplyContext(Of WorkingTimeModel))
         Dim dtParams As String = $"ContactID={ContactID}"
 
-        Dim SR As ServerModelListReplyContext(Of WorkingTimeModel) = Await GetModelListAsync(Of WorkingTimeModel)("WorkingTime/GetWorkingTimeModelListByContactID", dtParams).ConfigureAwait(False)
-        Return SR
+        Return Await GetModelListAsync(Of WorkingTimeModel)("WorkingTime/GetWorkingTimeModelListByContactID", dtParams).ConfigureAwait(False)
     End Function
 
 
@@ -745,8 +741,7 @@ Partial Public Class WorkingTimeProxy
     Public Async Function GetWorkingTimeToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, CustomerID As Guid, Owner As Guid, SyncSplitMode As DataEnums.SyncSplitModeEnum) As Task(Of ServerLKModelListReplyContext(Of WorkingTimeModel))
         ' This fetches the records changed since LastSyncDateTime from the central service, in
         ' pages of Take records starting at Offset.
-        Dim sr As ServerLKModelListReplyContext(Of WorkingTimeModel) = Await GetToSyncAsync(Of WorkingTimeModel)("WorkingTime", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
-        Return sr
+        Return Await GetToSyncAsync(Of WorkingTimeModel)("WorkingTime", LastSyncDateTime, Offset, Take, CustomerID, Owner, SyncSplitMode).ConfigureAwait(False)
     End Function
 
 End Class
