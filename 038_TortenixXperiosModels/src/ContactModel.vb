@@ -328,99 +328,85 @@ Public Class ContactModel
   ''' </summary>
   Public ReadOnly Property IsUser As Boolean
     Get
-      Dim RetVal As Boolean = (ContactCategory And 1) = 1
-      Return RetVal
+      Return (ContactCategory And 1) = 1
     End Get
   End Property
 
   Public ReadOnly Property IsDebtor As Boolean
     Get
-      Dim RetVal As Boolean = (ContactCategory And 2) = 2
-      Return RetVal
+      Return (ContactCategory And 2) = 2
     End Get
   End Property
 
   Public ReadOnly Property isCreditor As Boolean
     Get
-      Dim RetVal As Boolean = (ContactCategory And 4) = 4
-      Return RetVal
+      Return (ContactCategory And 4) = 4
     End Get
   End Property
 
   Public ReadOnly Property IsSchool As Boolean
     Get
-      Dim RetVal As Boolean = (ContactCategory And 8) = 8
-      Return RetVal
+      Return (ContactCategory And 8) = 8
     End Get
   End Property
 
   Public ReadOnly Property IsCentre As Boolean
     Get
-      Dim RetVal As Boolean = (ContactCategory And 16) = 16
-      Return RetVal
+      Return (ContactCategory And 16) = 16
     End Get
   End Property
 
   Public ReadOnly Property IsTeacher As Boolean
     Get
-      Dim RetVal As Boolean = (ContactCategory And 32) = 32
-      Return RetVal
+      Return (ContactCategory And 32) = 32
     End Get
   End Property
 
   Public ReadOnly Property isParentGuardian As Boolean
     Get
-      Dim RetVal As Boolean = (ContactCategory And 64) = 64
-      Return RetVal
+      Return (ContactCategory And 64) = 64
     End Get
   End Property
 
   Public ReadOnly Property isProspect As Boolean
     Get
-      Dim RetVal As Boolean = (ContactCategory And 128) = 128
-      Return RetVal
+      Return (ContactCategory And 128) = 128
     End Get
   End Property
 
   Public ReadOnly Property isGeneralContact As Boolean
     Get
-      Dim RetVal As Boolean = (ContactCategory And 256) = 256
-      Return RetVal
+      Return (ContactCategory And 256) = 256
     End Get
   End Property
 
   Public ReadOnly Property IsPupil As Boolean
     Get
-      Dim RetVal As Boolean = (ContactCategory And 512) = 512
-      Return RetVal
+      Return (ContactCategory And 512) = 512
     End Get
   End Property
 
   Public ReadOnly Property isEmployee As Boolean
     Get
-      Dim RetVal As Boolean = (ContactCategory And 1024) = 1024
-      Return RetVal
+      Return (ContactCategory And 1024) = 1024
     End Get
   End Property
 
   Public ReadOnly Property isBank As Boolean
     Get
-      Dim RetVal As Boolean = (ContactCategory And 2048) = 2048
-      Return RetVal
+      Return (ContactCategory And 2048) = 2048
     End Get
   End Property
 
   Public ReadOnly Property isNTD As Boolean
     Get
-      Dim RetVal As Boolean = (ContactCategory And 4096) = 4096
-      Return RetVal
+      Return (ContactCategory And 4096) = 4096
     End Get
   End Property
 
   Public ReadOnly Property isNTC As Boolean
     Get
-      Dim RetVal As Boolean = (ContactCategory And 8192) = 8192
-      Return RetVal
+      Return (ContactCategory And 8192) = 8192
     End Get
   End Property
 
