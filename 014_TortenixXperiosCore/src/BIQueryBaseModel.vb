@@ -16,8 +16,7 @@ Public Class BIQueryBaseModel
             Dim props() As PropertyInfo = Me.GetType().GetProperties()
             For Each p As PropertyInfo In props
                 If p.Name = PropertyName Then
-                    Dim value As T = CType(p.GetValue(Me, Nothing), T)
-                    Return value
+                    Return CType(p.GetValue(Me, Nothing), T)
                 End If
             Next
             Return Nothing
@@ -34,8 +33,7 @@ Public Class BIQueryBaseModel
             Dim props() As PropertyInfo = Me.GetType().GetProperties()
             For Each p As PropertyInfo In props
                 If p.Name = PropertyName Then
-                    Dim value As Object = p.GetValue(Me, Nothing)
-                    Return value
+                    Return p.GetValue(Me, Nothing)
                 End If
             Next
             Return Nothing

@@ -32,8 +32,7 @@ Public Class Cryptography : Implements IDisposable
         decryptStream.FlushFinalBlock()
       End Using
 
-      Dim result As String = Encoding.UTF8.GetString(textStreamed.ToArray)
-      Return result
+      Return Encoding.UTF8.GetString(textStreamed.ToArray)
     Catch ex As Exception
       Return "Unable to Decrypt" '(continue if cannot be decrypted)
     End Try
