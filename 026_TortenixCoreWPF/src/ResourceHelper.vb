@@ -36,8 +36,7 @@ Public Class ResourceHelper
     If IconText IsNot Nothing Then
       Dim converter As New GeometryConverter
       ' The icon text must be path markup, or the converter throws.
-      Dim MyGeometry As Geometry = converter.ConvertFromInvariantString(IconText)
-      Return MyGeometry
+      Return converter.ConvertFromInvariantString(IconText)
     End If
     Return Nothing
   End Function

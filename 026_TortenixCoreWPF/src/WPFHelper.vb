@@ -148,8 +148,7 @@ Public Class WPFHelper
 									FlowDirection.LeftToRight,
 									New Typeface(ff, FontStyle, FontWeight, FontStretches.Normal), Fontsize, Brushes.Black, 1)
 		' Math.Round rounds halves to even, so a width of 12.5 gives 12 and 13.5 gives 14.
-		Dim Retval = New Size(Math.Round(ft.Width, 0), Math.Round(ft.Height))
-		Return Retval
+		Return New Size(Math.Round(ft.Width, 0), Math.Round(ft.Height))
 	End Function
 	''' <summary>
 	''' Same as the Double overload, with the Short size widened to Double.
@@ -159,7 +158,6 @@ Public Class WPFHelper
 		Dim ft As New FormattedText(Text, Globalization.CultureInfo.CurrentCulture,
 									FlowDirection.LeftToRight,
 									New Typeface(ff, FontStyle, FontWeight, FontStretches.Normal), Fontsize, Brushes.Black, 1)
-		Dim Retval = New Size(Math.Round(ft.Width, 0), Math.Round(ft.Height))
-		Return Retval
+		Return New Size(Math.Round(ft.Width, 0), Math.Round(ft.Height))
 	End Function
 End Class

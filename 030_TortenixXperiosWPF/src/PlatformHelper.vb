@@ -162,8 +162,7 @@ Public Class PlatformHelper
     End Function
 
     Public Overridable Function GetDocumentsFolder(ProductName As String, IsProduction As Boolean) As String Implements IPlatformHelper.GetDocumentsFolder
-        Dim MyDoc As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Tortenix\" & GetFileName(ProductName, IsProduction)
-        Return MyDoc
+        Return Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Tortenix\" & GetFileName(ProductName, IsProduction)
     End Function
 
     Public Overridable Function GetTempFolder() As String Implements IPlatformHelper.GetTempFolder

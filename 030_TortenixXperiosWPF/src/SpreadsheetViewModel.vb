@@ -164,8 +164,7 @@ Public Class SpreadsheetViewModel
         Next
 
 
-        Dim r As Core.ServerReplyContext = New Core.ServerReplyContext()
-        Return r
+        Return New Core.ServerReplyContext()
     End Function
 
 
