@@ -96,8 +96,7 @@ Public Class CollectionDisplayContainerViewModel
         ' RecordCardViewModel returns.
         Me.DisplayPanelCollectionViewModel.Reset(recordCard)
         recordCard.RefreshToolBar(True)
-        Dim SRC As ServerReplyContext = Await recordCard.LoadSelectedRecordCardAsync
-        Return SRC
+        Return Await recordCard.LoadSelectedRecordCardAsync
     End Function
 
     ''' <summary>

@@ -966,8 +966,7 @@ Partial Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBase
     End Function
 
     Public Overridable Async Function BeforeUpdateUserCode() As Task(Of ServerReplyContext)
-        Dim msg As ServerReplyContext = Await Task.Run(Function() New ServerReplyContext())
-        Return msg
+        Return Await Task.Run(Function() New ServerReplyContext())
     End Function
 
     ' The Xperios names of the hooks above: a card overrides one of the two names, and the Async

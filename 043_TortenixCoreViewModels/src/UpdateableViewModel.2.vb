@@ -329,8 +329,7 @@ Partial Public MustInherit Class UpdateableViewModel
         ' Using disposes the screen update even when the operation throws, so the busy state
         ' is not left on.
         Using New UnitOfScreenUpdate(owner, BusyContent, UpdateStages, 2)
-            Dim result As T = Await operation()
-            Return result
+            Return Await operation()
         End Using
     End Function
 

@@ -32,8 +32,7 @@ Public Class ProxyHelper
         Dim Proxy As Type = DataProxyAssembly.GetType(GetDataProxyAssemblyName() & "." & TableName & "Proxy")
         If Proxy Is Nothing Then Return Nothing
         ' The proxy needs a public parameterless constructor, or this throws.
-        Dim Instance As Object = Activator.CreateInstance(Proxy)
-        Return Instance
+        Return Activator.CreateInstance(Proxy)
     End Function
 
     ''' <summary>
