@@ -50,8 +50,7 @@ Public Class ZendevioAuditProxy
 
     Public Async Function GetZendevioAuditAuditDetailsXMLAsync(ZendevioAudit As Guid) As Task(Of ServerObjectReplyContext(Of String))
         Dim Query As String = "ZendevioAudit=" & ZendevioAudit.ToString
-        Dim Result As ServerObjectReplyContext(Of String) = Await GetObjectAsync(Of String)("ZendevioAudit/GetZendevioAuditAuditDetailsXML", Query).ConfigureAwait(False)
-        Return Result
+        Return Await GetObjectAsync(Of String)("ZendevioAudit/GetZendevioAuditAuditDetailsXML", Query).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateZendevioAuditAsync(ZendevioAuditModel As ZendevioAuditModel) As Task(Of ServerReplyContext)

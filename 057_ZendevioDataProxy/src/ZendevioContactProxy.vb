@@ -14,19 +14,16 @@ Public Class ZendevioContactProxy
     Public Async Function GetZendevioContactListAsync(ByVal IncludeArchive As Boolean, ByVal Offset As Integer, ByVal Take As Integer) As Task(Of ServerModelListReplyContext(Of ZendevioContactModel))
         ' Boolean values are written into the query string as "True" or "False".
         Dim Parameters As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim ReplyContext As ServerModelListReplyContext(Of ZendevioContactModel) = Await Me.GetListAsync(Of ZendevioContactModel)("ZendevioContact/GetZendevioContactList", Parameters).ConfigureAwait(False)
-        Return ReplyContext
+        Return Await Me.GetListAsync(Of ZendevioContactModel)("ZendevioContact/GetZendevioContactList", Parameters).ConfigureAwait(False)
     End Function
     Public Async Function GetZendevioContactAsync(ByVal ZendevioID As Guid) As Task(Of ServerModelReplyContext(Of ZendevioContactModel))
         Dim Parameters As String = $"ZendevioID={ZendevioID}"
-        Dim ReplyContext As ServerModelReplyContext(Of ZendevioContactModel) = Await Me.GetAsync(Of ZendevioContactModel)("ZendevioContact", Parameters).ConfigureAwait(False)
-        Return ReplyContext
+        Return Await Me.GetAsync(Of ZendevioContactModel)("ZendevioContact", Parameters).ConfigureAwait(False)
     End Function
 
     Public Async Function GetZendevioContactByZendevioNameAsync(ByVal ZendevioName As String) As Task(Of ServerModelListReplyContext(Of ZendevioContactModel))
         Dim Parameters As String = $"ZendevioName={Uri.EscapeDataString(If(ZendevioName, ""))}"
-        Dim ReplyContext As ServerModelListReplyContext(Of ZendevioContactModel) = Await Me.GetListAsync(Of ZendevioContactModel)("ZendevioContact/GetZendevioContactByZendevioName", Parameters).ConfigureAwait(False)
-        Return ReplyContext
+        Return Await Me.GetListAsync(Of ZendevioContactModel)("ZendevioContact/GetZendevioContactByZendevioName", Parameters).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateZendevioContactAsync(ByVal ZendevioContactModel As ZendevioContactModel) As Task(Of ServerReplyContext)
@@ -61,8 +58,7 @@ Public Class ZendevioContactProxy
 
     Public Async Function GetZendevioContactByStartZendevioNameAsync(ByVal ZendevioName As String) As Task(Of ServerModelListReplyContext(Of ZendevioContactModel))
         Dim Parameters As String = $"ZendevioName={Uri.EscapeDataString(If(ZendevioName, ""))}"
-        Dim ReplyContext As ServerModelListReplyContext(Of ZendevioContactModel) = Await Me.GetListAsync(Of ZendevioContactModel)("ZendevioContact/GetZendevioContactByStartZendevioName", Parameters).ConfigureAwait(False)
-        Return ReplyContext
+        Return Await Me.GetListAsync(Of ZendevioContactModel)("ZendevioContact/GetZendevioContactByStartZendevioName", Parameters).ConfigureAwait(False)
     End Function
 
 

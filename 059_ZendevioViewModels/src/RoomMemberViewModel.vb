@@ -22,8 +22,7 @@ Partial Public Class RoomMemberViewModel
         Get
             ' When MemberType is null or matches no key, FirstOrDefault returns a default pair
             ' whose Value is Nothing.
-            Dim l = MemberTypeEnums.Where(Function(x) x.Key = Me.MemberType).FirstOrDefault
-            Return l
+            Return MemberTypeEnums.Where(Function(x) x.Key = Me.MemberType).FirstOrDefault
         End Get
     End Property
 

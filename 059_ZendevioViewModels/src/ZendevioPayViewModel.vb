@@ -1054,8 +1054,7 @@ Partial Public Class ZendevioPayViewModel
     Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
         If ItemModel IsNot Nothing Then Return New ServerReplyContext
 
-        Dim ReplyData = Await GetItemAsync()
-        Return ReplyData
+        Return Await GetItemAsync()
     End Function
 
 
