@@ -328,37 +328,37 @@ Public Class ContactModel
   ''' </summary>
   Public ReadOnly Property IsUser As Boolean
     Get
-      Return (ContactCategory And 1) = 1
+      Return (ContactCategory And ContactCategoryEnum.User) = ContactCategoryEnum.User
     End Get
   End Property
 
   Public ReadOnly Property IsDebtor As Boolean
     Get
-      Return (ContactCategory And 2) = 2
+      Return (ContactCategory And ContactCategoryEnum.Debtor) = ContactCategoryEnum.Debtor
     End Get
   End Property
 
   Public ReadOnly Property isCreditor As Boolean
     Get
-      Return (ContactCategory And 4) = 4
+      Return (ContactCategory And ContactCategoryEnum.Creditor) = ContactCategoryEnum.Creditor
     End Get
   End Property
 
   Public ReadOnly Property IsSchool As Boolean
     Get
-      Return (ContactCategory And 8) = 8
+      Return (ContactCategory And ContactCategoryEnum.School) = ContactCategoryEnum.School
     End Get
   End Property
 
   Public ReadOnly Property IsCentre As Boolean
     Get
-      Return (ContactCategory And 16) = 16
+      Return (ContactCategory And ContactCategoryEnum.Centre) = ContactCategoryEnum.Centre
     End Get
   End Property
 
   Public ReadOnly Property IsTeacher As Boolean
     Get
-      Return (ContactCategory And 32) = 32
+      Return (ContactCategory And ContactCategoryEnum.Teacher) = ContactCategoryEnum.Teacher
     End Get
   End Property
 
@@ -382,7 +382,7 @@ Public Class ContactModel
 
   Public ReadOnly Property IsPupil As Boolean
     Get
-      Return (ContactCategory And 512) = 512
+      Return (ContactCategory And ContactCategoryEnum.Pupil) = ContactCategoryEnum.Pupil
     End Get
   End Property
 
