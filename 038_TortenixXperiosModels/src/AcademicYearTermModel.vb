@@ -70,39 +70,39 @@ Public Class AcademicYearTermModel
         Dim tblName As String = "tblAcademicYearTerm"
         If UseMasterDatabase Then tblName = tblName & "Master"
         Dim aryTables As New List(Of String)
-        Dim x1 As New System.Text.StringBuilder
-        x1.AppendLine("CREATE TABLE " & tblName & "(")
+        Dim sb As New System.Text.StringBuilder
+        sb.AppendLine("CREATE TABLE " & tblName & "(")
         ' Columns follow the properties above. A Nullable property pairs with a NULL column and
         ' any other property with Not NULL, so change a property and its column together.
-        x1.AppendLine("  [AcademicYearTerm] [text]  Not NULL Primary Key, ")
-        x1.AppendLine("  [AcademicYearTermDsc] [nvarchar]  Not NULL, ")
-        x1.AppendLine("  [AcademicYear] [text]  Not NULL, ")
-        x1.AppendLine("  [TermNo] [tinyint]  Not NULL, ")
-        x1.AppendLine("  [FromDate] [datetime]  Not NULL, ")
-        x1.AppendLine("  [ToDate] [datetime]  Not NULL, ")
-        x1.AppendLine("  [BreakFromDate] [datetime]  NULL, ")
-        x1.AppendLine("  [BreakToDate] [datetime]  NULL, ")
-        x1.AppendLine("  [DefaultFirstSession] [datetime]  Not NULL, ")
-        x1.AppendLine("  [DefaultSessions] [tinyint]  Not NULL, ")
-        x1.AppendLine("  [BreakFromDate1] [datetime]  NULL, ")
-        x1.AppendLine("  [BreakToDate1] [datetime]  NULL, ")
-        x1.AppendLine("  [BreakFromDate2] [datetime]  NULL, ")
-        x1.AppendLine("  [BreakToDate2] [datetime]  NULL, ")
-        x1.AppendLine("  [OpenOrganisationInvoicing] [datetime]  NULL, ")
-        x1.AppendLine("  [OpenIndividualInvoicing] [datetime]  NULL, ")
-        x1.AppendLine("  [OpenOrganisationApplicationInvoicing] [datetime]  NULL, ")
-        x1.AppendLine("  [OpenIndividualApplicationInvoicing] [datetime]  NULL, ")
+        sb.AppendLine("  [AcademicYearTerm] [text]  Not NULL Primary Key, ")
+        sb.AppendLine("  [AcademicYearTermDsc] [nvarchar]  Not NULL, ")
+        sb.AppendLine("  [AcademicYear] [text]  Not NULL, ")
+        sb.AppendLine("  [TermNo] [tinyint]  Not NULL, ")
+        sb.AppendLine("  [FromDate] [datetime]  Not NULL, ")
+        sb.AppendLine("  [ToDate] [datetime]  Not NULL, ")
+        sb.AppendLine("  [BreakFromDate] [datetime]  NULL, ")
+        sb.AppendLine("  [BreakToDate] [datetime]  NULL, ")
+        sb.AppendLine("  [DefaultFirstSession] [datetime]  Not NULL, ")
+        sb.AppendLine("  [DefaultSessions] [tinyint]  Not NULL, ")
+        sb.AppendLine("  [BreakFromDate1] [datetime]  NULL, ")
+        sb.AppendLine("  [BreakToDate1] [datetime]  NULL, ")
+        sb.AppendLine("  [BreakFromDate2] [datetime]  NULL, ")
+        sb.AppendLine("  [BreakToDate2] [datetime]  NULL, ")
+        sb.AppendLine("  [OpenOrganisationInvoicing] [datetime]  NULL, ")
+        sb.AppendLine("  [OpenIndividualInvoicing] [datetime]  NULL, ")
+        sb.AppendLine("  [OpenOrganisationApplicationInvoicing] [datetime]  NULL, ")
+        sb.AppendLine("  [OpenIndividualApplicationInvoicing] [datetime]  NULL, ")
         ' These three columns have no property in this class.
-        x1.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
-        x1.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
-        x1.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        aryTables.Add(x1.ToString)
+        sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
+        sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
+        sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
+        aryTables.Add(sb.ToString)
 
-        x1 = new System.Text.StringBuilder
+        sb = new System.Text.StringBuilder
         ' The index name includes the table name, so the Master and plain tables can share one
         ' SQLite database without their index names clashing.
-        x1.AppendLine("CREATE INDEX " & tblName & "_AcademicYear " & "On " & tblName & " (AcademicYear)")
-        aryTables.Add(x1.ToString)
+        sb.AppendLine("CREATE INDEX " & tblName & "_AcademicYear " & "On " & tblName & " (AcademicYear)")
+        aryTables.Add(sb.ToString)
 
         ' Deleting first means running the list again leaves one registration row for this table,
         ' not two.

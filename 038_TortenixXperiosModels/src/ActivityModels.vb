@@ -59,15 +59,15 @@ Public Class ActivityCancelReasonModel
         Dim tblName As String = "tblActivityCancelReason"
         If UseMasterDatabase Then tblName = tblName & "Master"
         Dim aryTables As New List(Of String)
-        Dim x1 As New System.Text.StringBuilder
-        x1.AppendLine("CREATE TABLE " & tblName & "(")
-        x1.AppendLine("  [ActivityCancelReason] [text]  Not NULL Primary Key, ")
-        x1.AppendLine("  [ActivityCancelReasonDsc] [nvarchar]  Not NULL, ")
-        x1.AppendLine("  [Archive] [bit]  Not NULL, ")
-        x1.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
-        x1.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
-        x1.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        aryTables.Add(x1.ToString)
+        Dim sb As New System.Text.StringBuilder
+        sb.AppendLine("CREATE TABLE " & tblName & "(")
+        sb.AppendLine("  [ActivityCancelReason] [text]  Not NULL Primary Key, ")
+        sb.AppendLine("  [ActivityCancelReasonDsc] [nvarchar]  Not NULL, ")
+        sb.AppendLine("  [Archive] [bit]  Not NULL, ")
+        sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
+        sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
+        sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
+        aryTables.Add(sb.ToString)
 
         ' Deleting before inserting keeps a single row per table name when these statements are
         ' run again.
@@ -129,15 +129,15 @@ Public Class ActivityCategoryModel
         Dim tblName As String = "tblActivityCategory"
         If UseMasterDatabase Then tblName = tblName & "Master"
         Dim aryTables As New List(Of String)
-        Dim x1 As New System.Text.StringBuilder
-        x1.AppendLine("CREATE TABLE " & tblName & "(")
-        x1.AppendLine("  [ActivityCategory] [text]  Not NULL Primary Key, ")
-        x1.AppendLine("  [ActivityCategoryDsc] [nvarchar]  Not NULL, ")
-        x1.AppendLine("  [Archive] [bit]  Not NULL, ")
-        x1.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
-        x1.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
-        x1.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        aryTables.Add(x1.ToString)
+        Dim sb As New System.Text.StringBuilder
+        sb.AppendLine("CREATE TABLE " & tblName & "(")
+        sb.AppendLine("  [ActivityCategory] [text]  Not NULL Primary Key, ")
+        sb.AppendLine("  [ActivityCategoryDsc] [nvarchar]  Not NULL, ")
+        sb.AppendLine("  [Archive] [bit]  Not NULL, ")
+        sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
+        sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
+        sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
+        aryTables.Add(sb.ToString)
 
         aryTables.Add("delete from tblSyncTables where TableName='" & tblName & "'")
         aryTables.Add("Insert into tblSyncTables values ('" & tblName & "',2)")
@@ -199,27 +199,27 @@ Public Class ActivityGroupModel
         Dim tblName As String = "tblActivityGroup"
         If UseMasterDatabase Then tblName = tblName & "Master"
         Dim aryTables As New List(Of String)
-        Dim x1 As New System.Text.StringBuilder
-        x1.AppendLine("CREATE TABLE " & tblName & "(")
-        x1.AppendLine("  [ActivityGroup] [text]  Not NULL Primary Key, ")
-        x1.AppendLine("  [ActivityGroupDsc] [nvarchar]  Not NULL, ")
-        x1.AppendLine("  [TeacherActivityType] [text]  Not NULL, ")
-        x1.AppendLine("  [Faculty] [text]  NULL, ")
-        x1.AppendLine("  [Archive] [bit]  Not NULL, ")
-        x1.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
-        x1.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
-        x1.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        aryTables.Add(x1.ToString)
+        Dim sb As New System.Text.StringBuilder
+        sb.AppendLine("CREATE TABLE " & tblName & "(")
+        sb.AppendLine("  [ActivityGroup] [text]  Not NULL Primary Key, ")
+        sb.AppendLine("  [ActivityGroupDsc] [nvarchar]  Not NULL, ")
+        sb.AppendLine("  [TeacherActivityType] [text]  Not NULL, ")
+        sb.AppendLine("  [Faculty] [text]  NULL, ")
+        sb.AppendLine("  [Archive] [bit]  Not NULL, ")
+        sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
+        sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
+        sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
+        aryTables.Add(sb.ToString)
 
-        x1 = New System.Text.StringBuilder
+        sb = New System.Text.StringBuilder
         ' Both Guid reference columns are indexed. The names carry the table name so the Master
         ' variant gets its own indexes.
-        x1.AppendLine("CREATE INDEX " & tblName & "_Faculty " & "On " & tblName & " (Faculty)")
-        aryTables.Add(x1.ToString)
+        sb.AppendLine("CREATE INDEX " & tblName & "_Faculty " & "On " & tblName & " (Faculty)")
+        aryTables.Add(sb.ToString)
 
-        x1 = New System.Text.StringBuilder
-        x1.AppendLine("CREATE INDEX " & tblName & "_TeacherActivityType " & "On " & tblName & " (TeacherActivityType)")
-        aryTables.Add(x1.ToString)
+        sb = New System.Text.StringBuilder
+        sb.AppendLine("CREATE INDEX " & tblName & "_TeacherActivityType " & "On " & tblName & " (TeacherActivityType)")
+        aryTables.Add(sb.ToString)
 
         aryTables.Add("delete from tblSyncTables where TableName='" & tblName & "'")
         aryTables.Add("Insert into tblSyncTables values ('" & tblName & "',2)")
@@ -275,15 +275,15 @@ Public Class ActivityLevelModel
         Dim tblName As String = "tblActivityLevel"
         If UseMasterDatabase Then tblName = tblName & "Master"
         Dim aryTables As New List(Of String)
-        Dim x1 As New System.Text.StringBuilder
-        x1.AppendLine("CREATE TABLE " & tblName & "(")
-        x1.AppendLine("  [ActivityLevel] [text]  Not NULL Primary Key, ")
-        x1.AppendLine("  [ActivityLevelDsc] [nvarchar]  Not NULL, ")
-        x1.AppendLine("  [Archive] [bit]  Not NULL, ")
-        x1.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
-        x1.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
-        x1.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        aryTables.Add(x1.ToString)
+        Dim sb As New System.Text.StringBuilder
+        sb.AppendLine("CREATE TABLE " & tblName & "(")
+        sb.AppendLine("  [ActivityLevel] [text]  Not NULL Primary Key, ")
+        sb.AppendLine("  [ActivityLevelDsc] [nvarchar]  Not NULL, ")
+        sb.AppendLine("  [Archive] [bit]  Not NULL, ")
+        sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
+        sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
+        sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
+        aryTables.Add(sb.ToString)
 
         aryTables.Add("delete from tblSyncTables where TableName='" & tblName & "'")
         aryTables.Add("Insert into tblSyncTables values ('" & tblName & "',1)")
@@ -356,32 +356,32 @@ Public Class ActivityModel
         Dim tblName As String = "tblActivity"
         If UseMasterDatabase Then tblName = tblName & "Master"
         Dim aryTables As New List(Of String)
-        Dim x1 As New System.Text.StringBuilder
-        x1.AppendLine("CREATE TABLE " & tblName & "(")
-        x1.AppendLine("  [Activity] [text]  Not NULL Primary Key, ")
-        x1.AppendLine("  [ActivityDsc] [nvarchar]  Not NULL, ")
-        x1.AppendLine("  [ActivityGroup] [text]  Not NULL, ")
-        x1.AppendLine("  [ResourceGroup] [text]  NULL, ")
-        x1.AppendLine("  [RequiresSubjects] [bit]  Not NULL, ")
-        x1.AppendLine("  [ReportDiscipline] [text]  NULL, ")
-        x1.AppendLine("  [Archive] [bit]  Not NULL, ")
-        x1.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
-        x1.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
-        x1.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        aryTables.Add(x1.ToString)
+        Dim sb As New System.Text.StringBuilder
+        sb.AppendLine("CREATE TABLE " & tblName & "(")
+        sb.AppendLine("  [Activity] [text]  Not NULL Primary Key, ")
+        sb.AppendLine("  [ActivityDsc] [nvarchar]  Not NULL, ")
+        sb.AppendLine("  [ActivityGroup] [text]  Not NULL, ")
+        sb.AppendLine("  [ResourceGroup] [text]  NULL, ")
+        sb.AppendLine("  [RequiresSubjects] [bit]  Not NULL, ")
+        sb.AppendLine("  [ReportDiscipline] [text]  NULL, ")
+        sb.AppendLine("  [Archive] [bit]  Not NULL, ")
+        sb.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
+        sb.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
+        sb.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
+        aryTables.Add(sb.ToString)
 
-        x1 = New System.Text.StringBuilder
+        sb = New System.Text.StringBuilder
         ' One index per Guid reference column. The two nullable ones also hold NULL rows.
-        x1.AppendLine("CREATE INDEX " & tblName & "_ActivityGroup " & "On " & tblName & " (ActivityGroup)")
-        aryTables.Add(x1.ToString)
+        sb.AppendLine("CREATE INDEX " & tblName & "_ActivityGroup " & "On " & tblName & " (ActivityGroup)")
+        aryTables.Add(sb.ToString)
 
-        x1 = New System.Text.StringBuilder
-        x1.AppendLine("CREATE INDEX " & tblName & "_ReportDiscipline " & "On " & tblName & " (ReportDiscipline)")
-        aryTables.Add(x1.ToString)
+        sb = New System.Text.StringBuilder
+        sb.AppendLine("CREATE INDEX " & tblName & "_ReportDiscipline " & "On " & tblName & " (ReportDiscipline)")
+        aryTables.Add(sb.ToString)
 
-        x1 = New System.Text.StringBuilder
-        x1.AppendLine("CREATE INDEX " & tblName & "_ResourceGroup " & "On " & tblName & " (ResourceGroup)")
-        aryTables.Add(x1.ToString)
+        sb = New System.Text.StringBuilder
+        sb.AppendLine("CREATE INDEX " & tblName & "_ResourceGroup " & "On " & tblName & " (ResourceGroup)")
+        aryTables.Add(sb.ToString)
 
         aryTables.Add("delete from tblSyncTables where TableName='" & tblName & "'")
         ' Registered with 5, unlike the 1 or 2 used by the other tables in this file.
