@@ -1331,12 +1331,12 @@ Public Class ZendevioContactViewModelCollection
 
    Private Async Function TakeNewPictureAsync() As Task
 
-      Dim foo As Byte() = Await Bootstrapper.PlatformHelper.TakePictureAsync()
-      If foo IsNot Nothing Then
+      Dim PictureBytes As Byte() = Await Bootstrapper.PlatformHelper.TakePictureAsync()
+      If PictureBytes IsNot Nothing Then
          ' An empty or Nothing capture, such as a cancelled camera, leaves the preview and buttons
          ' unchanged.
-         If foo.Length > 0 Then
-            tbPreview = foo
+         If PictureBytes.Length > 0 Then
+            tbPreview = PictureBytes
             PhotoTaken = True
          End If
       End If
