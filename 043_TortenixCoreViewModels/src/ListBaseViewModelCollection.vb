@@ -415,7 +415,7 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
         Get
             ' Reads IsSelected on every item in VmList, deleted ones included, rather than on
             ' the filtered list.
-            Return VmList.Where(Function(x) CType(x, IListItemBaseViewModel).IsSelected)
+            Return VmList.Where(Function(x) x.IsSelected)
         End Get
     End Property
 
