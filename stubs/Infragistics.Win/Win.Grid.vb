@@ -1073,8 +1073,6 @@ Namespace Infragistics.Win.UltraWinGrid
         Private Sub BoundListChanged(sender As Object, e As ListChangedEventArgs)
             If e.ListChangedType = ListChangedType.ItemChanged Then Return
             Dim activeObject = If(m_ActiveRow Is Nothing, Nothing, m_ActiveRow.ListObject)
-            Dim source = m_DataSource
-            m_DataSource = source
             DataBind()
             If activeObject IsNot Nothing Then m_ActiveRow = m_Rows.FirstOrDefault(Function(r) Object.Equals(r.ListObject, activeObject))
         End Sub
