@@ -604,8 +604,7 @@ Namespace Infragistics.Win.Misc
             Dim buttons As New FlowLayoutPanel() With {.Dock = DockStyle.Bottom, .Height = 26}
             For Each b In AlertButtons.Where(Function(x) x.Visible)
                 Dim btn As New Button() With {.Text = If(b.Appearance.Image Is Nothing, b.Key, ""), .Image = TryCast(b.Appearance.Image, Image), .Width = 24, .Height = 22}
-                Dim alertButton = b
-                AddHandler btn.Click, Sub() RaiseEvent AlertButtonClicked(Me, New AlertButtonClickedEventArgs(alertButton, windowInfo))
+                AddHandler btn.Click, Sub() RaiseEvent AlertButtonClicked(Me, New AlertButtonClickedEventArgs(b, windowInfo))
                 buttons.Controls.Add(btn)
             Next
             Dim footer As New Label() With {.Dock = DockStyle.Bottom, .Text = StripTags(windowInfo.FooterText)}

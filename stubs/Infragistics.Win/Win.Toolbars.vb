@@ -1120,8 +1120,7 @@ Namespace Infragistics.Win.UltraWinToolbars
                     Dim entry As New ToolStripMenuItem(If(galleryItem.Title, galleryItem.Key)) With {.ToolTipText = galleryItem.ToolTipTextFormatted}
                     Dim galleryImage = TryCast(galleryItem.Settings.Appearance.Image, Image)
                     If galleryImage IsNot Nothing Then entry.Image = galleryImage
-                    Dim clicked = galleryItem
-                    AddHandler entry.Click, Sub() OnGalleryToolItemClick(New GalleryToolItemEventArgs(gallery, clicked))
+                    AddHandler entry.Click, Sub() OnGalleryToolItemClick(New GalleryToolItemEventArgs(gallery, galleryItem))
                     item.DropDownItems.Add(entry)
                 Next
                 Return item
