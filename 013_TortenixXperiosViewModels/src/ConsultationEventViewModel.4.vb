@@ -136,8 +136,7 @@ Partial Public Class ConsultationEventViewModel
             ' With no academic year chosen, this returns the default Date value (MinValue), not a
             ' null.
             If AcademicYear_AcademicYearLK IsNot Nothing Then
-                ' DirectCast throws if the lookup item is not an AcademicYearLKViewModel.
-                Return DirectCast(AcademicYear_AcademicYearLK, LKAcademicYearViewModel).YearStart
+                Return AcademicYear_AcademicYearLK.YearStart
             End If
 
             Return Nothing
@@ -148,7 +147,7 @@ Partial Public Class ConsultationEventViewModel
     Public ReadOnly Property YearEnd As Date 'Remoted loading of AcademicYear End
         Get
             If AcademicYear_AcademicYearLK IsNot Nothing Then
-                Return DirectCast(AcademicYear_AcademicYearLK, LKAcademicYearViewModel).YearEnd
+                Return AcademicYear_AcademicYearLK.YearEnd
             End If
 
             Return Nothing
