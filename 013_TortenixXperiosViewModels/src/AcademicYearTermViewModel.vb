@@ -1620,7 +1620,7 @@ Public Class AcademicYearTermViewModel
         Me.ItemModelBase = ItemModel
         Me.LKViewModel = LKViewModel
         Me.Attached = Attach
-        CType(Me, ListItemBaseViewModel).ComplexViewModel = ComplexViewModel
+        Me.ComplexViewModel = ComplexViewModel
         ' Only attached items join the collection's list, and only attached items later mark
         ' the collection as modified.
         If Attach Then Me.ParentCollection.VmList.Add(Me)

@@ -285,7 +285,7 @@ Partial Public Class ConsultationEventBookingViewModel
         Me.LKViewModel = LKViewModel
         Me.Attached = Attach
         ' The cast sets the flag declared on ListItemBaseViewModel, the base that owns it.
-        DirectCast(Me, ListItemBaseViewModel).ComplexViewModel = ComplexViewModel
+        Me.ComplexViewModel = ComplexViewModel
         If Attach Then Me.ParentCollection.VmList.Add(Me)
         ' This description is fixed for every booking item, whatever the parent collection is.
         ItemTypeDsc = "ConsultationEventBookings"

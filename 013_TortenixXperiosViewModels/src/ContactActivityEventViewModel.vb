@@ -757,7 +757,7 @@ Public Class ContactActivityEventViewModel
         Me.ItemModelBase = ItemModel
         Me.LKViewModel = LKViewModel
         Me.Attached = Attach
-        DirectCast(Me, ListItemBaseViewModel).ComplexViewModel = ComplexViewModel
+        Me.ComplexViewModel = ComplexViewModel
         ' Requires a non-Nothing ParentCollection whenever Attach is True. ParentViewModel
         ' tolerates Nothing through ?., but this line does not.
         If Attach Then Me.ParentCollection.VmList.Add(Me)
