@@ -520,43 +520,43 @@ Partial Public Class ConfigurationViewModel
             If Not UserGetFormattedValue(NameOf(PupilConsent3ServiceTypeCategoryGroup), l_value) Then
                 ' Each category is one bit of the Int32. Masking with its enum value and
                 ' testing for more than zero checks that bit alone, whatever else is set.
-                If (CType(PupilConsent3ServiceTypeCategoryGroup, Int32) And CType(RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition, Int32)) > 0 Then
+                If (PupilConsent3ServiceTypeCategoryGroup And CType(RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition, Int32)) > 0 Then
                     ' The separator goes in only once something has already been written, so a
                     ' single category has no leading " And ".
                     If l_value <> "" Then l_value = l_value & " And "
                     l_value = l_value & "Centre Tuition"
                 End If
-                If (CType(PupilConsent3ServiceTypeCategoryGroup, Int32) And CType(RemissionModel.ServiceTypeCategoryGroupEnum.Exams, Int32)) > 0 Then
+                If (PupilConsent3ServiceTypeCategoryGroup And CType(RemissionModel.ServiceTypeCategoryGroupEnum.Exams, Int32)) > 0 Then
                     If l_value <> "" Then l_value = l_value & " And "
                     l_value = l_value & "Exams"
                 End If
-                If (CType(PupilConsent3ServiceTypeCategoryGroup, Int32) And CType(RemissionModel.ServiceTypeCategoryGroupEnum.ResourceHire, Int32)) > 0 Then
+                If (PupilConsent3ServiceTypeCategoryGroup And CType(RemissionModel.ServiceTypeCategoryGroupEnum.ResourceHire, Int32)) > 0 Then
                     If l_value <> "" Then l_value = l_value & " And "
                     l_value = l_value & "Resource Hire"
                 End If
-                If (CType(PupilConsent3ServiceTypeCategoryGroup, Int32) And CType(RemissionModel.ServiceTypeCategoryGroupEnum.SchoolTuition, Int32)) > 0 Then
+                If (PupilConsent3ServiceTypeCategoryGroup And CType(RemissionModel.ServiceTypeCategoryGroupEnum.SchoolTuition, Int32)) > 0 Then
                     If l_value <> "" Then l_value = l_value & " And "
                     l_value = l_value & "School Tuition"
                 End If
-                If (CType(PupilConsent3ServiceTypeCategoryGroup, Int32) And CType(RemissionModel.ServiceTypeCategoryGroupEnum.Studies, Int32)) > 0 Then
+                If (PupilConsent3ServiceTypeCategoryGroup And CType(RemissionModel.ServiceTypeCategoryGroupEnum.Studies, Int32)) > 0 Then
                     If l_value <> "" Then l_value = l_value & " And "
                     l_value = l_value & "Studies"
                 End If
-                If (CType(PupilConsent3ServiceTypeCategoryGroup, Int32) And CType(RemissionModel.ServiceTypeCategoryGroupEnum.Auditions, Int32)) > 0 Then
+                If (PupilConsent3ServiceTypeCategoryGroup And CType(RemissionModel.ServiceTypeCategoryGroupEnum.Auditions, Int32)) > 0 Then
                     If l_value <> "" Then l_value = l_value & " And "
                     l_value = l_value & "Auditions"
                 End If
-                If (CType(PupilConsent3ServiceTypeCategoryGroup, Int32) And CType(RemissionModel.ServiceTypeCategoryGroupEnum.HomeTuition, Int32)) > 0 Then
+                If (PupilConsent3ServiceTypeCategoryGroup And CType(RemissionModel.ServiceTypeCategoryGroupEnum.HomeTuition, Int32)) > 0 Then
                     If l_value <> "" Then l_value = l_value & " And "
                     l_value = l_value & "HomeTuition"
                 End If
-                If (CType(PupilConsent3ServiceTypeCategoryGroup, Int32) And CType(RemissionModel.ServiceTypeCategoryGroupEnum.Events, Int32)) > 0 Then
+                If (PupilConsent3ServiceTypeCategoryGroup And CType(RemissionModel.ServiceTypeCategoryGroupEnum.Events, Int32)) > 0 Then
                     If l_value <> "" Then l_value = l_value & " And "
                     l_value = l_value & "Events"
                 End If
                 ' The checks run in a fixed order, so the text always lists categories in this
                 ' order, not in the order they were ticked.
-                If (CType(PupilConsent3ServiceTypeCategoryGroup, Int32) And CType(RemissionModel.ServiceTypeCategoryGroupEnum.GroupMembership, Int32)) > 0 Then
+                If (PupilConsent3ServiceTypeCategoryGroup And CType(RemissionModel.ServiceTypeCategoryGroupEnum.GroupMembership, Int32)) > 0 Then
                     If l_value <> "" Then l_value = l_value & " And "
                     l_value = l_value & "Group Membership"
                 End If
