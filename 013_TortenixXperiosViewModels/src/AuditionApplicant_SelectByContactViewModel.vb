@@ -96,7 +96,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return "01-Jan-2000"
 			ElseIf Not ItemModel Is Nothing Then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).ApplicationDateTime
+				Return ItemModel.ApplicationDateTime
 			Else
 				Return  Nothing
 			End If
@@ -108,7 +108,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 				' handed the model property and the new value. PropertyModified must receive the
 				' value from before the change.
 				Dim oldValue As Date = ItemModel.ApplicationDateTime
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).ApplicationDateTime, value, NameOf(ApplicationDateTime)) then
+				If ChangePropertyValue(ItemModel.ApplicationDateTime, value, NameOf(ApplicationDateTime)) then
 						RaisePropertyChanged(NameOf(ApplicationDateTime))
 						' The formatted text is derived from ApplicationDateTime, so bindings to
 						' it must be told to refresh whenever the date changes.
@@ -193,7 +193,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return "(ApplicationRef Value)"
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).ApplicationRef
+				Return ItemModel.ApplicationRef
 			Else
 				Return Nothing
 			End If
@@ -204,7 +204,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			' set or change recorded. To blank the field, assign "" instead.
 			If Not ItemModel is Nothing AndAlso Not Value is Nothing Then
 				Dim oldValue As String = ItemModel.ApplicationRef
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).ApplicationRef, value, NameOf(ApplicationRef)) then
+				If ChangePropertyValue(ItemModel.ApplicationRef, value, NameOf(ApplicationRef)) then
 						RaisePropertyChanged(NameOf(ApplicationRef))
 				End if
 				ItemModel.MarkAsModified
@@ -273,7 +273,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).Audition
+				Return ItemModel.Audition
 			Else
 				Return  Nothing
 			End If
@@ -282,7 +282,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As Guid)
 			If Not ItemModel is Nothing then
 				Dim oldValue As Guid = ItemModel.Audition
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).Audition, value, NameOf(Audition)) then
+				If ChangePropertyValue(ItemModel.Audition, value, NameOf(Audition)) then
 						RaisePropertyChanged(NameOf(Audition))
 				End if
 				ItemModel.MarkAsModified
@@ -348,7 +348,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).AuditionApplicant
+				Return ItemModel.AuditionApplicant
 			Else
 				Return  Nothing
 			End If
@@ -357,7 +357,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As Guid)
 			If Not ItemModel is Nothing then
 				Dim oldValue As Guid = ItemModel.AuditionApplicant
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).AuditionApplicant, value, NameOf(AuditionApplicant)) then
+				If ChangePropertyValue(ItemModel.AuditionApplicant, value, NameOf(AuditionApplicant)) then
 						RaisePropertyChanged(NameOf(AuditionApplicant))
 				End if
 				ItemModel.MarkAsModified
@@ -423,7 +423,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return "(AuditionDsc Value)"
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).AuditionDsc
+				Return ItemModel.AuditionDsc
 			Else
 				Return Nothing
 			End If
@@ -432,7 +432,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As String)
 			If Not ItemModel is Nothing AndAlso Not Value is Nothing Then
 				Dim oldValue As String = ItemModel.AuditionDsc
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).AuditionDsc, value, NameOf(AuditionDsc)) then
+				If ChangePropertyValue(ItemModel.AuditionDsc, value, NameOf(AuditionDsc)) then
 						RaisePropertyChanged(NameOf(AuditionDsc))
 				End if
 				ItemModel.MarkAsModified
@@ -501,7 +501,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return "(AuditionStatus Value)"
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).AuditionStatus
+				Return ItemModel.AuditionStatus
 			Else
 				Return Nothing
 			End If
@@ -510,7 +510,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As String)
 			If Not ItemModel is Nothing AndAlso Not Value is Nothing Then
 				Dim oldValue As String = ItemModel.AuditionStatus
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).AuditionStatus, value, NameOf(AuditionStatus)) then
+				If ChangePropertyValue(ItemModel.AuditionStatus, value, NameOf(AuditionStatus)) then
 						RaisePropertyChanged(NameOf(AuditionStatus))
 				End if
 				ItemModel.MarkAsModified
@@ -579,10 +579,10 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			ElseIf Not ItemModel Is Nothing then
 				' A missing Booker is passed back as Nothing, so the nullable type keeps "no
 				' booker" distinct from any Guid.
-				If CType(ItemModel, AuditionApplicant_SelectByContactModel).Booker Is Nothing Then
+				If ItemModel.Booker Is Nothing Then
 					Return Nothing
 				Else
-					Return CType(ItemModel, AuditionApplicant_SelectByContactModel).Booker
+					Return ItemModel.Booker
 				End If
 			Else
 				Return  Nothing
@@ -592,7 +592,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As Guid?)
 			If Not ItemModel is Nothing then
 				Dim oldValue As Guid? = ItemModel.Booker
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).Booker, value, NameOf(Booker)) then
+				If ChangePropertyValue(ItemModel.Booker, value, NameOf(Booker)) then
 						RaisePropertyChanged(NameOf(Booker))
 						' Booker_Visible depends on whether Booker is Nothing. A change between
 						' null and a value can flip the field's Browse-mode visibility, so that
@@ -684,7 +684,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return "(FirstName Value)"
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).BookerFirstName
+				Return ItemModel.BookerFirstName
 			Else
 				Return Nothing
 			End If
@@ -693,7 +693,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As String)
 			If Not ItemModel is Nothing AndAlso Not Value is Nothing Then
 				Dim oldValue As String = ItemModel.BookerFirstName
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).BookerFirstName, value, NameOf(BookerFirstName)) then
+				If ChangePropertyValue(ItemModel.BookerFirstName, value, NameOf(BookerFirstName)) then
 						RaisePropertyChanged(NameOf(BookerFirstName))
 				End if
 				ItemModel.MarkAsModified
@@ -763,7 +763,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return "(LastName Value)"
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).BookerLastName
+				Return ItemModel.BookerLastName
 			Else
 				Return Nothing
 			End If
@@ -772,7 +772,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As String)
 			If Not ItemModel is Nothing AndAlso Not Value is Nothing Then
 				Dim oldValue As String = ItemModel.BookerLastName
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).BookerLastName, value, NameOf(BookerLastName)) then
+				If ChangePropertyValue(ItemModel.BookerLastName, value, NameOf(BookerLastName)) then
 						RaisePropertyChanged(NameOf(BookerLastName))
 				End if
 				ItemModel.MarkAsModified
@@ -841,7 +841,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return "(Title Value)"
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).BookerTitle
+				Return ItemModel.BookerTitle
 			Else
 				Return Nothing
 			End If
@@ -850,7 +850,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As String)
 			If Not ItemModel is Nothing AndAlso Not Value is Nothing Then
 				Dim oldValue As String = ItemModel.BookerTitle
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).BookerTitle, value, NameOf(BookerTitle)) then
+				If ChangePropertyValue(ItemModel.BookerTitle, value, NameOf(BookerTitle)) then
 						RaisePropertyChanged(NameOf(BookerTitle))
 				End if
 				ItemModel.MarkAsModified
@@ -919,10 +919,10 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 			ElseIf Not ItemModel Is Nothing then
-				If CType(ItemModel, AuditionApplicant_SelectByContactModel).Debtor Is Nothing Then
+				If ItemModel.Debtor Is Nothing Then
 					Return Nothing
 				Else
-					Return CType(ItemModel, AuditionApplicant_SelectByContactModel).Debtor
+					Return ItemModel.Debtor
 				End If
 			Else
 				Return  Nothing
@@ -932,7 +932,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As Guid?)
 			If Not ItemModel is Nothing then
 				Dim oldValue As Guid? = ItemModel.Debtor
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).Debtor, value, NameOf(Debtor)) then
+				If ChangePropertyValue(ItemModel.Debtor, value, NameOf(Debtor)) then
 						RaisePropertyChanged(NameOf(Debtor))
 						' Debtor_Visible checks Debtor for Nothing, so it is refreshed along with
 						' the value.
@@ -1019,7 +1019,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return "(ContactName Value)"
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).DebtorContactName
+				Return ItemModel.DebtorContactName
 			Else
 				Return Nothing
 			End If
@@ -1028,7 +1028,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As String)
 			If Not ItemModel is Nothing AndAlso Not Value is Nothing Then
 				Dim oldValue As String = ItemModel.DebtorContactName
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).DebtorContactName, value, NameOf(DebtorContactName)) then
+				If ChangePropertyValue(ItemModel.DebtorContactName, value, NameOf(DebtorContactName)) then
 						RaisePropertyChanged(NameOf(DebtorContactName))
 				End if
 				ItemModel.MarkAsModified
@@ -1097,7 +1097,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return "(FirstName Value)"
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).DebtorFirstName
+				Return ItemModel.DebtorFirstName
 			Else
 				Return Nothing
 			End If
@@ -1106,7 +1106,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As String)
 			If Not ItemModel is Nothing AndAlso Not Value is Nothing Then
 				Dim oldValue As String = ItemModel.DebtorFirstName
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).DebtorFirstName, value, NameOf(DebtorFirstName)) then
+				If ChangePropertyValue(ItemModel.DebtorFirstName, value, NameOf(DebtorFirstName)) then
 						RaisePropertyChanged(NameOf(DebtorFirstName))
 				End if
 				ItemModel.MarkAsModified
@@ -1175,7 +1175,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return False
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).DebtorIndividual
+				Return ItemModel.DebtorIndividual
 			Else
 				Return  False
 			End If
@@ -1186,7 +1186,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			' the string setters.
 			If Not ItemModel is Nothing then
 				Dim oldValue As Boolean = ItemModel.DebtorIndividual
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).DebtorIndividual, value, NameOf(DebtorIndividual)) then
+				If ChangePropertyValue(ItemModel.DebtorIndividual, value, NameOf(DebtorIndividual)) then
 						RaisePropertyChanged(NameOf(DebtorIndividual))
 				End if
 				ItemModel.MarkAsModified
@@ -1254,7 +1254,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return "(LastName Value)"
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).DebtorLastName
+				Return ItemModel.DebtorLastName
 			Else
 				Return Nothing
 			End If
@@ -1263,7 +1263,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As String)
 			If Not ItemModel is Nothing AndAlso Not Value is Nothing Then
 				Dim oldValue As String = ItemModel.DebtorLastName
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).DebtorLastName, value, NameOf(DebtorLastName)) then
+				If ChangePropertyValue(ItemModel.DebtorLastName, value, NameOf(DebtorLastName)) then
 						RaisePropertyChanged(NameOf(DebtorLastName))
 				End if
 				ItemModel.MarkAsModified
@@ -1330,7 +1330,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return "(Title Value)"
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).DebtorTitle
+				Return ItemModel.DebtorTitle
 			Else
 				Return Nothing
 			End If
@@ -1339,7 +1339,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As String)
 			If Not ItemModel is Nothing AndAlso Not Value is Nothing Then
 				Dim oldValue As String = ItemModel.DebtorTitle
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).DebtorTitle, value, NameOf(DebtorTitle)) then
+				If ChangePropertyValue(ItemModel.DebtorTitle, value, NameOf(DebtorTitle)) then
 						RaisePropertyChanged(NameOf(DebtorTitle))
 				End if
 				ItemModel.MarkAsModified
@@ -1420,7 +1420,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return "01-Jan-2000"
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).EndDate
+				Return ItemModel.EndDate
 			Else
 				Return  Nothing
 			End If
@@ -1429,7 +1429,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As Date)
 			If Not ItemModel is Nothing then
 				Dim oldValue As Date = ItemModel.EndDate
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).EndDate, value, NameOf(EndDate)) then
+				If ChangePropertyValue(ItemModel.EndDate, value, NameOf(EndDate)) then
 						RaisePropertyChanged(NameOf(EndDate))
 						RaisePropertyChanged(NameOf(EndDate_Formatted))
 				End if
@@ -1499,7 +1499,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return "(FirstName Value)"
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).PupilFirstName
+				Return ItemModel.PupilFirstName
 			Else
 				Return Nothing
 			End If
@@ -1508,7 +1508,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As String)
 			If Not ItemModel is Nothing AndAlso Not Value is Nothing Then
 				Dim oldValue As String = ItemModel.PupilFirstName
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).PupilFirstName, value, NameOf(PupilFirstName)) then
+				If ChangePropertyValue(ItemModel.PupilFirstName, value, NameOf(PupilFirstName)) then
 						RaisePropertyChanged(NameOf(PupilFirstName))
 				End if
 				ItemModel.MarkAsModified
@@ -1577,10 +1577,10 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			ElseIf Not ItemModel Is Nothing then
 				' A null PupilID on the model is returned as Nothing, which PupilID_IsChecked and
 				' PupilID_Visible read as "no pupil".
-				If CType(ItemModel, AuditionApplicant_SelectByContactModel).PupilID Is Nothing Then
+				If ItemModel.PupilID Is Nothing Then
 					Return Nothing
 				Else
-					Return CType(ItemModel, AuditionApplicant_SelectByContactModel).PupilID
+					Return ItemModel.PupilID
 				End If
 			Else
 				Return  Nothing
@@ -1590,7 +1590,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As Guid?)
 			If Not ItemModel is Nothing then
 				Dim oldValue As Guid? = ItemModel.PupilID
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).PupilID, value, NameOf(PupilID)) then
+				If ChangePropertyValue(ItemModel.PupilID, value, NameOf(PupilID)) then
 						RaisePropertyChanged(NameOf(PupilID))
 						' PupilID_Visible checks PupilID for Nothing, so it is refreshed along
 						' with the value.
@@ -1677,7 +1677,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return "(LastName Value)"
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).PupilLastName
+				Return ItemModel.PupilLastName
 			Else
 				Return Nothing
 			End If
@@ -1686,7 +1686,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As String)
 			If Not ItemModel is Nothing AndAlso Not Value is Nothing Then
 				Dim oldValue As String = ItemModel.PupilLastName
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).PupilLastName, value, NameOf(PupilLastName)) then
+				If ChangePropertyValue(ItemModel.PupilLastName, value, NameOf(PupilLastName)) then
 						RaisePropertyChanged(NameOf(PupilLastName))
 				End if
 				ItemModel.MarkAsModified
@@ -1766,7 +1766,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return "01-Jan-2000"
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).StartDate
+				Return ItemModel.StartDate
 			Else
 				Return  Nothing
 			End If
@@ -1775,7 +1775,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 		Set (value As Date)
 			If Not ItemModel is Nothing then
 				Dim oldValue As Date = ItemModel.StartDate
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).StartDate, value, NameOf(StartDate)) then
+				If ChangePropertyValue(ItemModel.StartDate, value, NameOf(StartDate)) then
 						RaisePropertyChanged(NameOf(StartDate))
 						RaisePropertyChanged(NameOf(StartDate_Formatted))
 				End if
@@ -1845,7 +1845,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			If IsDesignMode
 				Return "(Status Value)"
 			ElseIf Not ItemModel Is Nothing then
-				Return CType(ItemModel, AuditionApplicant_SelectByContactModel).Status
+				Return ItemModel.Status
 			Else
 				Return Nothing
 			End If
@@ -1856,7 +1856,7 @@ Public Class AuditionApplicant_SelectByContactViewModel
 			' status.
 			If Not ItemModel is Nothing AndAlso Not Value is Nothing Then
 				Dim oldValue As String = ItemModel.Status
-				If ChangePropertyValue(CType(ItemModel, AuditionApplicant_SelectByContactModel).Status, value, NameOf(Status)) then
+				If ChangePropertyValue(ItemModel.Status, value, NameOf(Status)) then
 						RaisePropertyChanged(NameOf(Status))
 				End if
 				ItemModel.MarkAsModified
