@@ -537,8 +537,7 @@ Partial Public Class ActivityRateLanguageViewModel
         If ItemModel IsNot Nothing Then Return New ServerReplyContext
         ' Loads by the current ActivityRateLanguage key, which comes from the lookup row's "ID"
         ' while no model is loaded. The mask is 0.
-        Dim rep = Await GetItemAsync(0)
-        Return rep
+        Return Await GetItemAsync(0)
     End Function
     ''' <summary>
     ''' Load the ActivityRateLanguage record with ID = ActivityRateLanguage

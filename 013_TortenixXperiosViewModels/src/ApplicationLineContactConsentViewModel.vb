@@ -405,8 +405,7 @@ Public Class ApplicationLineContactConsentViewModel
   ''' </summary>
   Public Shadows Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
     If ItemModel IsNot Nothing Then Return New ServerReplyContext
-    Dim ctx = Await GetItemAsync()
-    Return ctx
+    Return Await GetItemAsync()
   End Function
 
   Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)

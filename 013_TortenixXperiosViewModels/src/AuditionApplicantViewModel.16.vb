@@ -661,8 +661,7 @@ Partial Public Class AuditionApplicantViewModel
         ' instead.
         Dim serverReply As ServerReplyContext = Await MyBase.EnsurePupilActivityItemLoadedAsync()
         If serverReply.Status = ServerReplyCodeEnum.Ok Then
-            Dim serverReply2 = Await LoadLKAuditionApplicantItemsAsync()
-            Return serverReply2
+            Return Await LoadLKAuditionApplicantItemsAsync()
         Else
             Return serverReply
         End If

@@ -334,13 +334,11 @@ Public Class BankHolidayViewModel
     ''' There are no linked tables, so a new ServerReplyContext is always returned.
     ''' </summary>
     Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
-        Dim rslt = Await Task.FromResult(New ServerReplyContext)
-        Return rslt
+        Return Await Task.FromResult(New ServerReplyContext)
     End Function
 
     Protected Overloads Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-        Dim groupRslt As ServerReplyContext = Await Task.FromResult(New ServerReplyContext)
-        Return groupRslt
+        Return Await Task.FromResult(New ServerReplyContext)
     End Function
 
 #End Region

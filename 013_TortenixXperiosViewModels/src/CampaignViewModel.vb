@@ -227,8 +227,7 @@ Public Class CampaignViewModel
 	End Sub
 	Public Overrides Async Function GetItemAsync(ByVal ID As Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 		Me.ID = ID
-		Dim ServerReplyContext = Await GetItemAsync(IncludeDependantsMask)
-		Return ServerReplyContext
+		Return Await GetItemAsync(IncludeDependantsMask)
 	End Function
 
 	Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)

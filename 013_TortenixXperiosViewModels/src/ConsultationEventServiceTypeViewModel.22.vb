@@ -72,8 +72,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
     Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
         ' An item that is already loaded is not fetched again; an empty reply is returned.
         If Not (Me.ItemModel Is Nothing) Then Return New ServerReplyContext
-        Dim ctx As ServerReplyContext = Await Me.GetItemAsync()
-        Return ctx
+        Return Await Me.GetItemAsync()
     End Function
 
     Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)

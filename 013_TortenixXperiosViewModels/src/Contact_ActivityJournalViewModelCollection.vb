@@ -1091,8 +1091,7 @@ Public Class Contact_ActivityJournalViewModelCollection
         ' The list is emptied before the first page, because GetItemsAsync loads with
         ' ClearList left False and would append to the old entries.
         Me.VmList.Clear()
-        Dim LoadContext As ServerReplyContext = Await Me.GetItemsAsync()
-        Return LoadContext
+        Return Await Me.GetItemsAsync()
 
     End Function
 
@@ -1112,8 +1111,7 @@ Public Class Contact_ActivityJournalViewModelCollection
         Me.Offset = 0
         Me.MoreAvailable = True
         Me.VmList.Clear()
-        Dim LoadContext As ServerReplyContext = Await Me.GetItemsAsync()
-        Return LoadContext
+        Return Await Me.GetItemsAsync()
 
     End Function
 
@@ -1132,8 +1130,7 @@ Public Class Contact_ActivityJournalViewModelCollection
         Me.Offset = 0
         Me.MoreAvailable = True
         Me.VmList.Clear()
-        Dim LoadContext As ServerReplyContext = Await Me.GetItemsAsync()
-        Return LoadContext
+        Return Await Me.GetItemsAsync()
 
     End Function
 

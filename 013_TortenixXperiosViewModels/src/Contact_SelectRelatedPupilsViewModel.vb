@@ -308,8 +308,7 @@ Public Class Contact_SelectRelatedPupilsViewModel
             ' The root always comes from the parent collection. A row with no collection has no
             ' root.
             If ParentCollection Is Nothing Then Return Nothing
-            Dim VM As IUpdateableViewModel = ParentCollection.RootViewModel
-            Return VM
+            Return ParentCollection.RootViewModel
         End Get
     End Property
 
