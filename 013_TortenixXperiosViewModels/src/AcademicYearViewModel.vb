@@ -1383,7 +1383,7 @@ Public Class AcademicYearViewModel
     Private Function FindClosest(ByVal StartDate As Date, ByVal DayOfWeek As DayOfWeek) As Date
         ' Day number as DayOfWeek defines it, Sunday = 0 through Saturday = 6. Every offset below
         ' relies on this numbering.
-        Dim tmp1 As Integer = Integer.Parse(StartDate.DayOfWeek)
+        Dim StartDayNo As Integer = Integer.Parse(StartDate.DayOfWeek)
 
         Select Case DayOfWeek
 
@@ -1391,12 +1391,12 @@ Public Class AcademicYearViewModel
                 ' Add is 0 or negative from Monday to Thursday, so those days step back to that
                 ' week's Monday. For example, Wednesday 4 Sep 2024 gives -2, which is Monday 2
                 ' Sep. Sunday gives +1, the next day.
-                Dim Add As Integer = 1 - tmp1
+                Dim Add As Integer = 1 - StartDayNo
 
                 ' Friday (5) and Saturday (6) would step back 4 or 5 days, so they jump forward to
                 ' the coming Monday instead. Friday 6 Sep 2024 gives 7 + 1 - 5 = 3, which is
                 ' Monday 9 Sep.
-                If tmp1 > 4 Then
+                If StartDayNo > 4 Then
                     Return StartDate.AddDays(7 + Add)
 
                 Else
@@ -1405,12 +1405,12 @@ Public Class AcademicYearViewModel
                 End If
 
             Case DayOfWeek.Friday
-                Dim add As Integer = 5 - tmp1
+                Dim add As Integer = 5 - StartDayNo
 
                 ' Sunday would give +5, the Friday of the coming week, so it steps back 2 days to
                 ' the Friday just gone. Saturday takes the else branch: 5 - 6 = -1, also the
                 ' Friday just gone.
-                If tmp1 = 0 Then
+                If StartDayNo = 0 Then
                     Return StartDate.AddDays(-2)
 
                 Else
@@ -1421,7 +1421,7 @@ Public Class AcademicYearViewModel
             Case Else
                 ' Any other day stays inside the Sunday-to-Saturday week of StartDate, going back
                 ' or forward. For example, Saturday from a Wednesday is +3.
-                Return StartDate.AddDays(Integer.Parse(DayOfWeek) - tmp1)
+                Return StartDate.AddDays(Integer.Parse(DayOfWeek) - StartDayNo)
 
         End Select
 
