@@ -71,11 +71,11 @@ Public Class ActivityRate_SelectByProspectusItemViewModelCollection
     '''ActivityRate_SelectByProspectusItem_Select returns a list of rows
     Public Async Function GetItemsAsync(ProspectusItem As System.Guid, Optional ClearList As Boolean = False) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.ActivityRate_SelectByProspectusItemModel))
         Dim ser As New Tortenix.Xperios.DataProxy.ActivityRateProxy(Me.UseMaster, False)
-        Dim uw As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.ActivityRate_SelectByProspectusItemModel) = Await ser.SelectByProspectusItemAsync(ProspectusItem).ConfigureAwait(False)
+        Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.ActivityRate_SelectByProspectusItemModel) = Await ser.SelectByProspectusItemAsync(ProspectusItem).ConfigureAwait(False)
         ' The reply is returned even when Success is False; the caller has to check Success,
         ' because the list is then left as it was.
-        Await Me.LoadListAsync(uw, ClearList).ConfigureAwait(False)
-        Return uw
+        Await Me.LoadListAsync(ServerReply, ClearList).ConfigureAwait(False)
+        Return ServerReply
     End Function
 
 
