@@ -157,14 +157,14 @@ Partial Public Class ActivityPlanViewModelCollection
 
         ' Same pattern as the lists above. VAT codes load last, so they wait on every earlier
         ' call.
-        Dim rrData = Await (New DataProxy.VATCodeProxy(UseMaster, False)).VATCodeLookupAsync("")
+        Dim rVATCode = Await (New DataProxy.VATCodeProxy(UseMaster, False)).VATCodeLookupAsync("")
 
-        Dim rvms As New List(Of LKVATCodeViewModel)
-        If rrData.Success Then
-            For Each itm In rrData.ModelList
-                rvms.Add(New LKVATCodeViewModel With {.LKVATCodeModel = itm})
+        Dim vmsVATCode As New List(Of LKVATCodeViewModel)
+        If rVATCode.Success Then
+            For Each itm In rVATCode.ModelList
+                vmsVATCode.Add(New LKVATCodeViewModel With {.LKVATCodeModel = itm})
             Next
-            Me.VATCodeLK = rvms
+            Me.VATCodeLK = vmsVATCode
         Else
             Me.VATCodeLK = New List(Of LKVATCodeViewModel)
         End If
