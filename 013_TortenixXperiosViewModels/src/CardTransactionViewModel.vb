@@ -1954,7 +1954,7 @@ Partial Public Class CardTransactionViewModel
 			' first would throw InvalidCastException on other entry types. HasValue is tested
 			' before the comparison so that a receipt without a card transaction is skipped
 			' and never compared as Nothing. A new list is built on every read.
-			Return ContactLedgerViewModelCollection.VmList.Where(Function(x) (x.TransType = 520 AndAlso DirectCast(x, DLReceiptViewModel).CardTransaction.HasValue AndAlso DirectCast(x, DLReceiptViewModel).CardTransaction = CardTransaction)).ToList()
+			Return ContactLedgerViewModelCollection.VmList.Where(Function(x) (x.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt AndAlso DirectCast(x, DLReceiptViewModel).CardTransaction.HasValue AndAlso DirectCast(x, DLReceiptViewModel).CardTransaction = CardTransaction)).ToList()
 
 		End Get
 	End Property

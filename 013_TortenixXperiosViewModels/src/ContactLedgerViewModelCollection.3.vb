@@ -41,15 +41,15 @@ Partial Public Class ContactLedgerViewModelCollection
 
                 Case "ToggleInvoiceStatus"
 
-                    Return CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = 110
+                    Return CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice
 
                 Case "EmailInvoiceLink"
                     Return CurrentListViewModel IsNot Nothing AndAlso
-                CurrentListViewModel.TransType = 110 AndAlso Not CurrentListViewModel.IsAdded
+                CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice AndAlso Not CurrentListViewModel.IsAdded
 
                 Case "ViewInvoice"
                     Return CurrentListViewModel IsNot Nothing AndAlso
-               CurrentListViewModel.TransType = 110 AndAlso Not CurrentListViewModel.IsAdded
+               CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice AndAlso Not CurrentListViewModel.IsAdded
 
                 Case "EmailCreditLink"
                     ' If the credit test fails on either tab, the case falls out of the Select
@@ -57,14 +57,14 @@ Partial Public Class ContactLedgerViewModelCollection
                     If OnInvoicesTab() OrElse IsParentOnFinanceView Then
                         'Only Allow on Created credit notes
                         If CurrentListViewModel IsNot Nothing AndAlso CurrentRelatedTransaction IsNot Nothing AndAlso
-                        (CurrentRelatedTransaction.TransType = 120 OrElse CurrentRelatedTransaction.TransType = 120) AndAlso
+                        (CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerCredit OrElse CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerCredit) AndAlso
                         (CurrentRelatedTransaction.ItemModelBase Is Nothing OrElse CurrentRelatedTransaction.ItemModelBase.ObjectState <> ObjectStateEnum.Added) Then
                             Return True
                         End If
 
                     ElseIf OnLedgerTab() Then
                         'Ledger Screen
-                        If CurrentListViewModel IsNot Nothing AndAlso (CurrentListViewModel.TransType = 120 OrElse CurrentListViewModel.TransType = 120) AndAlso Not CurrentListViewModel.IsAdded Then
+                        If CurrentListViewModel IsNot Nothing AndAlso (CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerCredit OrElse CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerCredit) AndAlso Not CurrentListViewModel.IsAdded Then
                             Return True
                         End If
                     Else
@@ -77,13 +77,13 @@ Partial Public Class ContactLedgerViewModelCollection
                         If OnInvoicesTab() OrElse IsParentOnFinanceView Then
                             'Only Allow on Created credit notes
                             If CurrentRelatedTransaction IsNot Nothing AndAlso
-                        (CurrentRelatedTransaction.TransType = 120 OrElse CurrentRelatedTransaction.TransType = 120) AndAlso
+                        (CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerCredit OrElse CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerCredit) AndAlso
                         (CurrentRelatedTransaction.ItemModelBase Is Nothing OrElse CurrentRelatedTransaction.ItemModelBase.ObjectState <> ObjectStateEnum.Added) Then
                                 Return True
                             End If
                         ElseIf OnLedgerTab() Then
                             'Ledger Screen
-                            If (CurrentListViewModel.TransType = 120 OrElse CurrentListViewModel.TransType = 120) AndAlso
+                            If (CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerCredit OrElse CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerCredit) AndAlso
                 Not CurrentListViewModel.IsAdded Then
                                 Return True
                             End If
@@ -101,10 +101,10 @@ Partial Public Class ContactLedgerViewModelCollection
                         If OnInvoicesTab() OrElse IsParentOnFinanceView Then
                             'Only Allow on Created credit
                             Return CurrentRelatedTransaction IsNot Nothing AndAlso
-                        CurrentRelatedTransaction.TransType = 115 AndAlso Not CurrentListViewModel.IsAdded
+                        CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoiceLine AndAlso Not CurrentListViewModel.IsAdded
                         ElseIf OnLedgerTab() Then
                             'Ledger Screen
-                            If (CurrentListViewModel.TransType = 115) AndAlso
+                            If (CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoiceLine) AndAlso
                 Not CurrentListViewModel.IsAdded Then
                                 Return True
                             End If
@@ -119,7 +119,7 @@ Partial Public Class ContactLedgerViewModelCollection
                     ' The DirectCast below needs every TransType 110 row to be a
                     ' DLInvoiceViewModel; any other type throws InvalidCastException.
                     If CurrentListViewModel IsNot Nothing AndAlso
-                        CurrentListViewModel.TransType = 110 Then
+                        CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice Then
                         outstanding = DirectCast(Me.CurrentListViewModel, DLInvoiceViewModel).Outstanding
                         ' The limit applies to the magnitude, so credit balances qualify too.
                         ' With a limit of 100, outstanding -50 or 80 is allowed, while 0 or
@@ -131,7 +131,7 @@ Partial Public Class ContactLedgerViewModelCollection
 
                 Case "PostReceipt"
                     'Allow when invoices loaded Or on Ledger
-                    Return CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = 110
+                    Return CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice
 
 
                 Case "PostRefund"
@@ -140,10 +140,10 @@ Partial Public Class ContactLedgerViewModelCollection
                             ' Only type 520 with a positive value qualifies; a zero or
                             ' negative value returns False.
                             Return CurrentRelatedTransaction IsNot Nothing AndAlso
-                                CurrentRelatedTransaction.TransType = 520 AndAlso
+                                CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt AndAlso
                                 CurrentRelatedTransaction.TransValue > 0
                         ElseIf OnLedgerTab() Then
-                            Return CurrentListViewModel.TransType = 520 AndAlso
+                            Return CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt AndAlso
                                 CurrentListViewModel.TransValue > 0
                         Else
                             Return False
@@ -156,10 +156,10 @@ Partial Public Class ContactLedgerViewModelCollection
                     If CurrentListViewModel IsNot Nothing Then
                         If OnInvoicesTab() OrElse IsParentOnFinanceView Then
                             Return CurrentRelatedTransaction IsNot Nothing AndAlso
-                                CurrentRelatedTransaction.TransType = 520 AndAlso
+                                CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt AndAlso
                                 CurrentRelatedTransaction.TransValue > 0
                         ElseIf OnLedgerTab() Then
-                            Return CurrentListViewModel.TransType = 520 AndAlso
+                            Return CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt AndAlso
                                 CurrentListViewModel.TransValue > 0
                         Else
                             Return False
@@ -175,14 +175,14 @@ Partial Public Class ContactLedgerViewModelCollection
                             ' AndAlso short-circuits, so the cast runs only after the type
                             ' test passes.
                             Return (CurrentRelatedTransaction IsNot Nothing) AndAlso
-                            CurrentRelatedTransaction.TransType = 115 AndAlso
+                            CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoiceLine AndAlso
                             CType(CurrentRelatedTransaction, DLInvoiceLineViewModel).SourceType > 0
 
                         ElseIf OnLedgerTab() Then
                             ' On the ledger tab a non-invoice row returns Nothing, not False.
-                            If CurrentListViewModel.TransType = 110 Then
+                            If CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice Then
                                 Return (CurrentRelatedTransaction IsNot Nothing) AndAlso
-                                CurrentRelatedTransaction.TransType = 115 AndAlso
+                                CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoiceLine AndAlso
                                 CType(CurrentRelatedTransaction, DLInvoiceLineViewModel).SourceType > 0
                             End If
                         End If
@@ -192,13 +192,13 @@ Partial Public Class ContactLedgerViewModelCollection
                     If CurrentListViewModel IsNot Nothing Then
                         If OnInvoicesTab() OrElse IsParentOnFinanceView Then
                             Return (CurrentRelatedTransaction IsNot Nothing) AndAlso
-                            CurrentRelatedTransaction.TransType = 115 AndAlso
+                            CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoiceLine AndAlso
                             CType(CurrentRelatedTransaction, DLInvoiceLineViewModel).CalculationDsc <> ""
 
                         ElseIf OnLedgerTab() Then
-                            If CurrentListViewModel.TransType = 110 Then
+                            If CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice Then
                                 Return (CurrentRelatedTransaction IsNot Nothing) AndAlso
-                                CurrentRelatedTransaction.TransType = 115 AndAlso
+                                CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoiceLine AndAlso
                                 CType(CurrentRelatedTransaction, DLInvoiceLineViewModel).CalculationDsc <> ""
                             End If
                         End If
@@ -209,12 +209,12 @@ Partial Public Class ContactLedgerViewModelCollection
                         If OnInvoicesTab() OrElse IsParentOnFinanceView Then
                             ' Only types 120 and 560 in status P or R can be toggled.
                             Return CurrentRelatedTransaction IsNot Nothing AndAlso
-                                (CurrentRelatedTransaction.TransType = 120 OrElse CurrentRelatedTransaction.TransType = 560) AndAlso
+                                (CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerCredit OrElse CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerRefund) AndAlso
                                 (CurrentRelatedTransaction.Status = "P" OrElse CurrentRelatedTransaction.Status = "R")
 
                         ElseIf OnLedgerTab Then
                             Return CurrentListViewModel IsNot Nothing AndAlso
-                                (CurrentListViewModel.TransType = 120 OrElse CurrentListViewModel.TransType = 560) AndAlso
+                                (CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerCredit OrElse CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerRefund) AndAlso
                                 (CurrentListViewModel.Status = "P" OrElse CurrentListViewModel.Status = "R")
                         Else
                             Return False
@@ -236,13 +236,13 @@ Partial Public Class ContactLedgerViewModelCollection
                             ' not.
                             Return CurrentRelatedTransaction IsNot Nothing AndAlso
                                 ((CurrentRelatedTransaction.ItemModelBase IsNot Nothing AndAlso CurrentRelatedTransaction.ItemModelBase.IsAdded) OrElse
-                                CurrentRelatedTransaction.TransType = 120 OrElse CurrentRelatedTransaction.TransType = 125 OrElse CurrentRelatedTransaction.TransType = 520 OrElse CurrentRelatedTransaction.TransType = 810 OrElse
-                                (CurrentRelatedTransaction.TransType = 560 AndAlso (CurrentRelatedTransaction.Status = "P" OrElse CurrentRelatedTransaction.Status = "P")))
+                                CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerCredit OrElse CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerDebit OrElse CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt OrElse CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerJournal OrElse
+                                (CurrentRelatedTransaction.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerRefund AndAlso (CurrentRelatedTransaction.Status = "P" OrElse CurrentRelatedTransaction.Status = "P")))
 
                         ElseIf OnLedgerTab Then
                             Return (CurrentListViewModel.ItemModelBase IsNot Nothing AndAlso CurrentListViewModel.ItemModelBase.IsAdded) OrElse
-                                (CurrentListViewModel.TransType = 120 OrElse CurrentListViewModel.TransType = 125 OrElse CurrentListViewModel.TransType = 520) OrElse
-                                (CurrentListViewModel.TransType = 560 AndAlso (CurrentListViewModel.Status = "P" OrElse CurrentListViewModel.Status = "P"))
+                                (CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerCredit OrElse CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerDebit OrElse CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt) OrElse
+                                (CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerRefund AndAlso (CurrentListViewModel.Status = "P" OrElse CurrentListViewModel.Status = "P"))
 
                         End If
 
@@ -269,7 +269,7 @@ Partial Public Class ContactLedgerViewModelCollection
                         ElseIf OnLedgerTab Then
                             ' On the ledger tab a non-invoice row is always allowed; an
                             ' invoice row returns Nothing.
-                            If CurrentListViewModel.TransType <> 110 Then
+                            If CurrentListViewModel.TransType <> XperiosEnums.TransTypeEnum.DebtorLedgerInvoice Then
                                 Return True
                             End If
                         End If
@@ -285,7 +285,7 @@ Partial Public Class ContactLedgerViewModelCollection
                     ' 200 and Outstanding 150 is allowed, while 200 and 200 is not. Any row
                     ' with a non-default InvoiceTransID also qualifies.
                     Return OnLedgerTab() AndAlso CurrentListViewModel IsNot Nothing AndAlso
-                        ((CurrentListViewModel.TransType = 110 AndAlso
+                        ((CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice AndAlso
                         DirectCast(CurrentListViewModel, DLInvoiceViewModel).Outstanding <> CurrentListViewModel.TransValue) OrElse
                         CurrentListViewModel.InvoiceTransID <> Nothing)
 
@@ -293,7 +293,7 @@ Partial Public Class ContactLedgerViewModelCollection
                     ' This is the reverse of ResetItem: a non-invoice row whose InvoiceTransID
                     ' is still the default.
                     Return OnLedgerTab() AndAlso CurrentListViewModel IsNot Nothing AndAlso
-                (CurrentListViewModel.TransType <> 110 AndAlso
+                (CurrentListViewModel.TransType <> XperiosEnums.TransTypeEnum.DebtorLedgerInvoice AndAlso
                     CurrentListViewModel.InvoiceTransID = Nothing)
 
                 Case "BestAllocate"
@@ -306,7 +306,7 @@ Partial Public Class ContactLedgerViewModelCollection
                     ' must have its schedule expanded with status A.
                     If IsOnPaymentScheduleView AndAlso Me.PaymentScheduleViewModelCollection?.CurrentListViewModel IsNot Nothing AndAlso Me.PaymentScheduleViewModelCollection.CurrentListViewModel.Status = "A" Then
                         Return True
-                    ElseIf CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = 110 AndAlso
+                    ElseIf CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice AndAlso
                         CType(CurrentListViewModel, DLInvoiceViewModel).PaymentScheduleIsExpanded AndAlso CType(CurrentListViewModel, DLInvoiceViewModel).PaymentScheduleViewModel IsNot Nothing AndAlso
                         CType(CurrentListViewModel, DLInvoiceViewModel).PaymentScheduleViewModel.Status = "A" Then
                         Return True
@@ -319,7 +319,7 @@ Partial Public Class ContactLedgerViewModelCollection
                     ' expanded invoice only H, E or C qualify.
                     If IsOnPaymentScheduleView AndAlso Me.PaymentScheduleViewModelCollection?.CurrentListViewModel IsNot Nothing AndAlso Me.PaymentScheduleViewModelCollection.CurrentListViewModel.Status <> "A" Then
                         Return True
-                    ElseIf CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = 110 AndAlso
+                    ElseIf CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice AndAlso
                     CType(CurrentListViewModel, DLInvoiceViewModel).PaymentScheduleIsExpanded AndAlso CType(CurrentListViewModel, DLInvoiceViewModel).PaymentScheduleViewModel IsNot Nothing AndAlso
                      (CType(CurrentListViewModel, DLInvoiceViewModel).PaymentScheduleViewModel.Status = "H" OrElse CType(CurrentListViewModel, DLInvoiceViewModel).PaymentScheduleViewModel.Status = "E" OrElse CType(CurrentListViewModel, DLInvoiceViewModel).PaymentScheduleViewModel.Status = "C") Then
                         Return True
@@ -329,7 +329,7 @@ Partial Public Class ContactLedgerViewModelCollection
 
                 Case "ResetSchedule"
 
-                    If CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = 110 Then
+                    If CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice Then
                         'Check if current line is a F and attempt = 4
                         Dim invoiceViewModel As DLInvoiceViewModel = DirectCast(CurrentListViewModel, DLInvoiceViewModel)
 
@@ -349,7 +349,7 @@ Partial Public Class ContactLedgerViewModelCollection
 
 
                 Case "AdvanceSchedule", "RetreatSchedule", "EvenSchedule", "ReduceSchedule", "ExtendSchedule"
-                    If CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = 110 Then
+                    If CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice Then
                         Dim invoiceViewModel As DLInvoiceViewModel = DirectCast(CurrentListViewModel, DLInvoiceViewModel)
                         Return invoiceViewModel.PaymentScheduleIsExpanded AndAlso
                             invoiceViewModel.PaymentScheduleViewModel IsNot Nothing AndAlso
@@ -359,7 +359,7 @@ Partial Public Class ContactLedgerViewModelCollection
                     End If
 
                 Case "MonthlySchedule"
-                    If CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = 110 Then
+                    If CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice Then
                         Dim invoiceViewModel As DLInvoiceViewModel = DirectCast(CurrentListViewModel, DLInvoiceViewModel)
 
                         ' Needs the schedule collection to exist even when no schedule view
@@ -386,7 +386,7 @@ Partial Public Class ContactLedgerViewModelCollection
                     End If
 
                 Case "TermlySchedule"
-                    If CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = 110 Then
+                    If CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice Then
                         Dim invoiceViewModel As DLInvoiceViewModel = DirectCast(CurrentListViewModel, DLInvoiceViewModel)
                         If invoiceViewModel.PaymentScheduleIsExpanded AndAlso invoiceViewModel.PaymentScheduleViewModelCollection IsNot Nothing Then
                             'ONLY ALLOW A TERMLY SCHEDULE IF THERE IS NO VIEWMODEL CREATED FOR IT (whose createdate is resetoption date)

@@ -7,7 +7,7 @@ Partial Public Class ContactLedgerViewModelCollection
 
     Public Overrides Async Function CurrentListViewModelChangedAsync(value As IContactLedgerViewModel) As Task(Of Boolean)
         Using Coord = ToolbarCoordinator.BeginScope
-            If CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = 110 Then
+            If CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice Then
                 ' DirectCast assumes every entry with TransType 110 is a DLInvoiceViewModel;
                 ' any other type throws InvalidCastException. FirstOrDefault gives Nothing
                 ' when there are no related transactions.
@@ -21,10 +21,10 @@ Partial Public Class ContactLedgerViewModelCollection
                     ' notification is raised by hand to update bindings.
                     VmListSingle.RaisePropertyChanged("AllocatedBaseColour")
                 Next
-            ElseIf CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType <> 110 AndAlso CurrentListViewModel.InvoiceTransID <> Guid.Empty Then
+            ElseIf CurrentListViewModel IsNot Nothing AndAlso CurrentListViewModel.TransType <> XperiosEnums.TransTypeEnum.DebtorLedgerInvoice AndAlso CurrentListViewModel.InvoiceTransID <> Guid.Empty Then
                 'Invoice items related to this invoice
                 For Each VmListSingle As IContactLedgerViewModel In Me.VmList.Where(Function(x)
-                                                                                        Return x.TransType = 110 AndAlso x.InvoiceTransID = CurrentListViewModel.InvoiceTransID
+                                                                                        Return x.TransType = XperiosEnums.TransTypeEnum.DebtorLedgerInvoice AndAlso x.InvoiceTransID = CurrentListViewModel.InvoiceTransID
                                                                                     End Function)
                     VmListSingle.AllocatedBaseColour = TortenixCoreEnums.StandardColoursEnum.ForegroundContrast4
                     VmListSingle.RaisePropertyChanged("AllocatedBaseColour")
