@@ -5,9 +5,9 @@ Imports System.Threading
 
 ''' <summary>
 ''' One time slot of an audition (tblAuditionTimeSlot), the item of
-''' AuditionTimeSlotViewModelCollection. Written after ExamSessionTimeSlotViewModel with the
-''' members its callers use: every field is read from ItemModel when one is loaded, and otherwise
-''' from the lookup copy in LKAuditionTimeSlotViewModel; the setters only write to ItemModel.
+''' AuditionTimeSlotViewModelCollection, shaped like ExamSessionTimeSlotViewModel: every field
+''' is read from ItemModel when one is loaded, and otherwise from the lookup copy in
+''' LKAuditionTimeSlotViewModel; the setters only write to ItemModel.
 ''' </summary>
 Partial Public Class AuditionTimeSlotViewModel
     Inherits ListModifyItemBaseViewModel
