@@ -1,5 +1,3 @@
-Imports Tortenix.Xperios.Models
-
 ''' <summary>
 ''' The entries of one owner in one activity plan year (the activity's own sessions, or one
 ''' pupil's entries), make-ups left out, in session order, as the plan year's diarise and cost

@@ -1,7 +1,3 @@
-Imports Tortenix.Xperios.Core
-Imports Tortenix.Xperios.DataProxy
-Imports Tortenix.Xperios.Models
-
 ''' <summary>
 ''' The agreement a school books an activity plan under for one year: the SLA it comes under, the
 ''' year, and the bookings made for the plan's activity in that year.

@@ -1,6 +1,3 @@
-Imports Tortenix.Xperios.Core
-Imports Tortenix.Xperios.Models
-
 ''' <summary>
 ''' An activity plan's bookings as an SLA gathers them (SLAViewModel's LoadRelatedHire/Purchase/
 ''' TuitionDataAsync): the plan's model and its agreement, whose bookings the loaders below fetch for

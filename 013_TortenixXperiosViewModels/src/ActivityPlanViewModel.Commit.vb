@@ -1,8 +1,3 @@
-Imports Tortenix.Xperios.Core
-Imports Tortenix.Xperios.Core.DataEnums
-Imports Tortenix.Xperios.DataProxy
-Imports Tortenix.Xperios.Models
-
 ' The change logs that CommitExistingActivityAsync (ActivityPlanViewModel.25) commits the plan through.
 Partial Public Class ActivityPlanViewModel
 

@@ -1,5 +1,3 @@
-Imports Tortenix.Xperios.Models
-
 Partial Public Class ActivityPlanViewModel
 
     ''' <summary>

@@ -1,5 +1,3 @@
-Imports Tortenix.Xperios.Core
-
 Partial Public Class ActivityPlanViewModel
 
     ''' <summary>

@@ -1,6 +1,4 @@
 Imports System.Runtime.CompilerServices
-Imports Tortenix.Xperios.Core
-Imports Tortenix.Xperios.DataProxy
 
 ''' <summary>
 ''' Loads through the activity plan year proxy that need the view models of this part.

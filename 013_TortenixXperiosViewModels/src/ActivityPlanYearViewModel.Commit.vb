@@ -1,5 +1,3 @@
-Imports Tortenix.Xperios.Core
-
 ' A plan year as its plan's commit reads and saves it (ActivityPlanViewModel.CommitExistingActivityAsync).
 Partial Public Class ActivityPlanYearViewModel
 

@@ -1,6 +1,3 @@
-Imports Tortenix.Xperios.Core
-Imports Tortenix.Xperios.Models
-
 ' The schedule members that DiariseEntryChangedAsync and DiariseNewActivityAsync (ActivityPlanYearViewModel.14)
 ' call: a change made on one entry of this plan year is diarised onto the entries that follow it, and a new
 ' activity's sessions are made, over the schedule's diary (ActivityPlanViewModelCollection.DiaryViewModelCollection).

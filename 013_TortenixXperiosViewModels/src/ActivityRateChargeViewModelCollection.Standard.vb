@@ -1,5 +1,3 @@
-Imports Tortenix.Xperios.Models
-
 ' The standard charge a diary entry with no rate charge of its own takes (ActivityPlanYearViewModel.RecalculateCostAsync).
 Partial Public Class ActivityRateChargeViewModelCollection
 

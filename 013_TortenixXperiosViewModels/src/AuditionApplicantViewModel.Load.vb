@@ -1,7 +1,3 @@
-Imports Tortenix.Xperios.Core
-Imports Tortenix.Xperios.Models
-Imports Tortenix.Xperios.DataProxy
-
 ''' <summary>
 ''' What the applicant's load and save (AuditionApplicantViewModel.4) go through.
 ''' </summary>

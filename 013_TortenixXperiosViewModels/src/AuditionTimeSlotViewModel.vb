@@ -1,6 +1,3 @@
-Imports Tortenix.Xperios.Models
-Imports Tortenix.Xperios.Core
-Imports Tortenix.Xperios.DataProxy
 Imports System.Threading
 
 ''' <summary>

@@ -1,5 +1,3 @@
-Imports Tortenix.Xperios.Core
-
 ' The user's dashboard, which the console shows while DashboardMode is Dashboards (030 ConsoleView).
 Partial Public Class ConsoleViewModel
 

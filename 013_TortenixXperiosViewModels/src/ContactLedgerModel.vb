@@ -1,6 +1,3 @@
-Imports Tortenix.Xperios.Core
-Imports Tortenix.Xperios.Models
-
 ''' <summary>
 ''' The posting steps of a contact's ledger (ContactLedgerViewModelCollection.ContactLedgerModel):
 ''' a payment's values worked out for the account it credits or debits, a receipt added to the

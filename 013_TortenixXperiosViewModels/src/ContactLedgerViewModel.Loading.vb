@@ -1,5 +1,3 @@
-Imports Tortenix.Xperios.Core
-
 ''' <summary>
 ''' What the ledger documents' loaders call on the entry and the ledger: a lookup row
 ''' read again through a proxy's link (DLInvoiceViewModel.UpdateLKDataAsync), and the ledger's

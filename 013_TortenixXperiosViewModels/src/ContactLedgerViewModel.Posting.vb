@@ -1,6 +1,3 @@
-Imports Tortenix.Xperios.Core
-Imports Tortenix.Xperios.Models
-
 ''' <summary>
 ''' The posting steps a ledger entry takes part in (ContactLedgerViewModelCollection's invoice and
 ''' adjustment posts): the state a post has put it in, its lookup key, and the post of the ledger it

@@ -1,5 +1,3 @@
-Imports Tortenix.Xperios.Core
-Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Models.XperiosEnums
 
 ''' <summary>
