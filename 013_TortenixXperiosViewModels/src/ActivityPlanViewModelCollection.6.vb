@@ -644,7 +644,7 @@ Partial Public Class ActivityPlanViewModelCollection
 
                         Await dm.EnsureItemLoadedAsync
 
-                        If dm.ContactCategory = 512 Then
+                        If dm.ContactCategory = ContactCategoryEnum.Pupil Then
                             dm.StartDateTime = sdate
                             dm.RegisterKey = Nothing
 

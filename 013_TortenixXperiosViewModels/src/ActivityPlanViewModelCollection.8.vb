@@ -144,7 +144,7 @@ Partial Public Class ActivityPlanViewModelCollection
                         ' For contact category 32 on a plan with a venue, the picked entry is
                         ' kept as the teacher activity. Selection then switches to the diary
                         ' entry whose Owner is that VenueID.
-                        If SelectedActivity.ContactCategory = 32 AndAlso DiaryViewModelCollection.SelectedActivityPlanYearViewModel.ActivityPlanViewModel.VenueID IsNot Nothing Then
+                        If SelectedActivity.ContactCategory = ContactCategoryEnum.Teacher AndAlso DiaryViewModelCollection.SelectedActivityPlanYearViewModel.ActivityPlanViewModel.VenueID IsNot Nothing Then
                             SelectedTeacherActivity = SelectedActivity
                             SelectedActivity = DiaryViewModelCollection.VmList.Where(Function(vm) vm.Owner = DiaryViewModelCollection.SelectedActivityPlanYearViewModel.ActivityPlanViewModel.VenueID).FirstOrDefault
                         End If

@@ -30,7 +30,7 @@ Partial Public Class ActivityPlanYearViewModel
         Else
             ' When no week is selected, the lambda lets every session through and the earliest
             ' one overall is used.
-            SelectedActivity = Me.ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList.Where(Function(x) x.ActivityPlanYear = Me.ActivityPlanYear AndAlso x.ContactCategory = 32).OrderBy(Function(x) x.StartDateTime).Where(Function(x) SelectedWeekStart Is Nothing OrElse x.StartDateTime >= SelectedWeekStart.WeekStartDate).FirstOrDefault
+            SelectedActivity = Me.ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList.Where(Function(x) x.ActivityPlanYear = Me.ActivityPlanYear AndAlso x.ContactCategory = ContactCategoryEnum.Teacher).OrderBy(Function(x) x.StartDateTime).Where(Function(x) SelectedWeekStart Is Nothing OrElse x.StartDateTime >= SelectedWeekStart.WeekStartDate).FirstOrDefault
         End If
 
         Me.ActivityPlanViewModelCollection.EditDiaryInfoViewModel = New EditDiaryInfoViewModel(Me.RootViewModel, Me) With {
@@ -90,7 +90,7 @@ Partial Public Class ActivityPlanYearViewModel
                 m_WeekStartList.Add(New WeekStartViewModel(dvm.SessionNo, dvm.StartDateTime, dvm.AcademicYearTerm_TermNo))
             Next
         Else
-            For Each dvm In Me.ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList.Where(Function(x) If(x.ObjectState = Core.DataEnums.ObjectStateEnum.Delete, False, x.ActivityPlanYear = Me.ActivityPlanYear) AndAlso (x.ContactCategory = 16 OrElse x.ContactCategory = 8) AndAlso Not x.MakeUp).OrderBy(Function(x) x.SessionNo)
+            For Each dvm In Me.ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList.Where(Function(x) If(x.ObjectState = Core.DataEnums.ObjectStateEnum.Delete, False, x.ActivityPlanYear = Me.ActivityPlanYear) AndAlso (x.ContactCategory = ContactCategoryEnum.Centre OrElse x.ContactCategory = ContactCategoryEnum.School) AndAlso Not x.MakeUp).OrderBy(Function(x) x.SessionNo)
                 If dvm.StartDateTime IsNot Nothing Then m_WeekStartList.Add(New WeekStartViewModel(dvm.SessionNo, dvm.StartDateTime, dvm.AcademicYearTerm_TermNo))
             Next
         End If

@@ -19,7 +19,7 @@ Partial Public Class ActivityPlanYearViewModel
 
         Dim OrderedDiaryViewModelList As IOrderedEnumerable(Of DiaryViewModel)
         If Me.ActivityPlanViewModel.VenueID Is Nothing Then
-          OrderedDiaryViewModelList = From x In DiaryViewModelList Where x.ContactCategory = 32 Order By x.StartDateTime
+          OrderedDiaryViewModelList = From x In DiaryViewModelList Where x.ContactCategory = ContactCategoryEnum.Teacher Order By x.StartDateTime
         Else
           OrderedDiaryViewModelList = From x In DiaryViewModelList Where x.Owner = Me.ActivityPlanViewModel.VenueID Order By x.StartDateTime
         End If

@@ -17,7 +17,7 @@ Partial Public Class ActivityPlanYearViewModel
             ' Only diaries for this plan year with one of the two listed contact categories count
             ' as venue sessions. The result is ordered by SessionNo so the register and
             ' MaxSessions see the same sequence.
-            Dim diaries As IEnumerable(Of DiaryViewModel) = diaryCollection.VmList.Where(Function(x) x.ActivityPlanYear = ActivityPlanYear AndAlso (x.ContactCategory = 16 OrElse x.ContactCategory = 8))
+            Dim diaries As IEnumerable(Of DiaryViewModel) = diaryCollection.VmList.Where(Function(x) x.ActivityPlanYear = ActivityPlanYear AndAlso (x.ContactCategory = ContactCategoryEnum.Centre OrElse x.ContactCategory = ContactCategoryEnum.School))
             Return diaries.OrderBy(Function(x) x.SessionNo)
         End Get
     End Property

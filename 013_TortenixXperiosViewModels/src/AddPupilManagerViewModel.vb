@@ -697,7 +697,7 @@ Partial Public Class AddPupilManagerViewModel
                 ' The teacher comes from the first qualifying session only. It is looked up
                 ' across all diaries of the plan year with the same session number and
                 ' ContactCategory 32, whatever the owner.
-                firstDiaryViewModel = Me.ActivityPlanYearViewModel.ActivityPlanViewModel.ParentCollection.DiaryViewModelCollection.VmList.Where(Function(x) x.ActivityPlanYear = Me.ActivityPlanYearViewModel.ActivityPlanYear AndAlso x.SessionNo = item.SessionNo AndAlso x.ContactCategory = 32).FirstOrDefault()
+                firstDiaryViewModel = Me.ActivityPlanYearViewModel.ActivityPlanViewModel.ParentCollection.DiaryViewModelCollection.VmList.Where(Function(x) x.ActivityPlanYear = Me.ActivityPlanYearViewModel.ActivityPlanYear AndAlso x.SessionNo = item.SessionNo AndAlso x.ContactCategory = ContactCategoryEnum.Teacher).FirstOrDefault()
             End If
         Next
         For Each pupil In AddPupilList
