@@ -284,7 +284,6 @@ Partial Public Class ConsultationEventBookingViewModel
         Me.ItemModelBase = ItemModel
         Me.LKViewModel = LKViewModel
         Me.Attached = Attach
-        ' The cast sets the flag declared on ListItemBaseViewModel, the base that owns it.
         Me.ComplexViewModel = ComplexViewModel
         If Attach Then Me.ParentCollection.VmList.Add(Me)
         ' This description is fixed for every booking item, whatever the parent collection is.

@@ -56,8 +56,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property AuditionApplicant_VATCode_Visible As Boolean
         Get
             Dim result As Boolean
-            ' The cast only picks which declaration is bound. An Overridable member still
-            ' dispatches to its override. Hide and Show win over the value-based Auto rule.
+            ' Hide and Show win over the value-based Auto rule.
             Select Case Me.UserCodeCheckVisibility("AuditionApplicant_VATCode")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     result = False

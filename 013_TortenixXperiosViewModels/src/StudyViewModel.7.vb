@@ -943,8 +943,6 @@ Partial Public Class StudyViewModel
         ' The member grid shows pupil, debtor and finance columns but hides activity description
         ' and type, because every row belongs to this one study.
         Me.StudyMemberViewModelCollection = New PupilActivityViewModelCollection(Me, Me, True) With {.ShowActivityDscInGrid = False, .ShowActivityTypeInGrid = False, .ShowFinanceInGrid = True, .ShowPupilDetailsInGrid = True, .ShowPupil = True, .ShowDebtor = True}
-        ' The ledger constructor takes IUpdateableViewModel, so this view model is cast to that
-        ' interface for both owner arguments.
         Me.ContactLedgerViewModelCollection = New ContactLedgerViewModelCollection(Me, Me, False)
         Me.ContactActivityViewModelCollection = New ContactActivityViewModelCollection(Me, Me, False)
         Me.DiaryViewModelCollection = New DiaryViewModelCollection(Me, Me, False)

@@ -99,9 +99,6 @@ Partial Public Class DLInvoiceLineProxy
 							Try
 
 								UpdateSqlCmd.Parameters.AddWithValue("@TransLineID", object_dlinvoiceline.TransLineID.ToString)
-								' DirectCast throws if a model is not a
-								' LedgerTransactionModel. That exception is caught below and
-								' reported the same way as a database error.
 								UpdateSqlCmd.Parameters.AddWithValue("@TransID", object_dlinvoiceline.TransID.ToString)
 								UpdateSqlCmd.Parameters.AddWithValue("@TransLineNo", object_dlinvoiceline.TransLineNo)
 								UpdateSqlCmd.Parameters.AddWithValue("@VATCode", object_dlinvoiceline.VATCode.ToString)

@@ -82,8 +82,7 @@ Partial Public Class frmAnalysis
                 End If
                 Return True
             Case "RefreshDocument"
-                ' Redisplays whichever document GetCurrentAnalysisDocument returns. The cast fails
-                ' if it is not an AnalysisDocument.
+                ' Redisplays whichever document GetCurrentAnalysisDocument returns.
                 Me.GetCurrentAnalysisDocument.Display()
                 Return True
             Case "SaveDocumentDefinition"
