@@ -10,22 +10,19 @@ Public Class DayViewModel
 		Get
 			' Worked out on each read from the local clock; no change is raised when the date
 			' rolls over.
-			Dim xResult As Boolean = DayDate = Date.Now.Date
-			Return xResult
+			Return DayDate = Date.Now.Date
 		End Get
 	End Property
 	Public ReadOnly Property IsWeekend As Boolean
 		Get
 			' Only Saturday and Sunday count.
-			Dim xResult As Boolean = DayDate.DayOfWeek = DayOfWeek.Saturday OrElse DayDate.DayOfWeek = DayOfWeek.Sunday
-			Return xResult
+			Return DayDate.DayOfWeek = DayOfWeek.Saturday OrElse DayDate.DayOfWeek = DayOfWeek.Sunday
 		End Get
 	End Property
 
 	Public ReadOnly Property DayDate_Label As String
 		Get
-			Dim xResult As String = XperiosLanguage.GetLanguageString("DayDate_Label", "Day Date")
-			Return xResult
+			Return XperiosLanguage.GetLanguageString("DayDate_Label", "Day Date")
 		End Get
 	End Property
 
@@ -109,8 +106,7 @@ Public Class DayViewModel
 
 	Public ReadOnly Property Description_Label As String
 		Get
-			Dim xResult As String = XperiosLanguage.GetLanguageString("Description_Label", "Description")
-			Return xResult
+			Return XperiosLanguage.GetLanguageString("Description_Label", "Description")
 		End Get
 	End Property
 
@@ -144,8 +140,7 @@ Public Class DayViewModel
 
 	Public ReadOnly Property TimeSpan_Label As String
 		Get
-			Dim xResult As String = XperiosLanguage.GetLanguageString("TimeSpan_Label", "Time Span")
-			Return xResult
+			Return XperiosLanguage.GetLanguageString("TimeSpan_Label", "Time Span")
 		End Get
 	End Property
 
@@ -271,29 +266,25 @@ Public Class DayViewModel
 
 	Public ReadOnly Property LinkedItemType_ColLabel As String
 		Get
-			Dim xResult As String = XperiosLanguage.GetLanguageString("LinkedItemType_ColLabel", "Linked Item Type")
-			Return xResult
+			Return XperiosLanguage.GetLanguageString("LinkedItemType_ColLabel", "Linked Item Type")
 		End Get
 	End Property
 
 	Public ReadOnly Property LinkedItemName_ColLabel As String
 		Get
-			Dim xResult As String = XperiosLanguage.GetLanguageString("LinkedItemName_ColLabel", "Linked Item Name")
-			Return xResult
+			Return XperiosLanguage.GetLanguageString("LinkedItemName_ColLabel", "Linked Item Name")
 		End Get
 	End Property
 
 	Public ReadOnly Property TimePeriod_ColLabel As String
 		Get
-			Dim xResult As String = XperiosLanguage.GetLanguageString("TimePeriod_ColLabel", "Time Period")
-			Return xResult
+			Return XperiosLanguage.GetLanguageString("TimePeriod_ColLabel", "Time Period")
 		End Get
 	End Property
 
 	Public ReadOnly Property Description_ColLabel As String
 		Get
-			Dim xResult As String = XperiosLanguage.GetLanguageString("Description_ColLabel", "Description")
-			Return xResult
+			Return XperiosLanguage.GetLanguageString("Description_ColLabel", "Description")
 		End Get
 	End Property
 

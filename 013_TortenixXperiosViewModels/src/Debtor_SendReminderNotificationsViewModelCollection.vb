@@ -42,8 +42,7 @@ Public Class Debtor_SendReminderNotificationsViewModelCollection
   End Sub
 
   Public Overloads Function Add(Debtor_SendReminderNotificationsModel As Debtor_SendReminderNotificationsModel) As Debtor_SendReminderNotificationsViewModel
-    Dim ItemViewModel As New Debtor_SendReminderNotificationsViewModel(Me, True) With {.ItemModel = Debtor_SendReminderNotificationsModel}
-    Return ItemViewModel
+    Return New Debtor_SendReminderNotificationsViewModel(Me, True) With {.ItemModel = Debtor_SendReminderNotificationsModel}
   End Function
 
   Public Overloads Async Function GetItemsAsync() As Task(Of ServerModelListReplyContext(Of Debtor_SendReminderNotificationsModel))

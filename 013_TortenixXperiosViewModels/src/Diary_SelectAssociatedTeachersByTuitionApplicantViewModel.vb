@@ -63,8 +63,7 @@ Public Class Diary_SelectAssociatedTeachersByTuitionApplicantViewModelCollection
     Public Function Add(ByVal Diary_SelectAssociatedTeachersByTuitionApplicantModel As Diary_SelectAssociatedTeachersByTuitionApplicantModel) As Diary_SelectAssociatedTeachersByTuitionApplicantViewModel
         ' The constructor is given Attach True, so the new item adds itself to VmList; adding it
         ' again here would list it twice.
-        Dim NewItemViewModel As New Diary_SelectAssociatedTeachersByTuitionApplicantViewModel(Me, True) With {.ItemModel = Diary_SelectAssociatedTeachersByTuitionApplicantModel}
-        Return NewItemViewModel
+        Return New Diary_SelectAssociatedTeachersByTuitionApplicantViewModel(Me, True) With {.ItemModel = Diary_SelectAssociatedTeachersByTuitionApplicantModel}
     End Function
 
 

@@ -914,8 +914,7 @@ Public Class Diary_SelectByTeacherAndDateViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
             If ItemModel IsNot Nothing Then
-                Dim Value As DateTime = ItemModel.StartDateTime
-                Return Value
+                Return ItemModel.StartDateTime
             End If
             ' With no model, Return Nothing on a DateTime yields DateTime.MinValue.
             ' StartDateTime_Visible treats that value as empty.

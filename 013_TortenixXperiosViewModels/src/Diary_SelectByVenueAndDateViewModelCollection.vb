@@ -46,8 +46,7 @@ Public Class Diary_SelectByVenueAndDateViewModelCollection
 #End Region
 
 	Public Overloads Function Add(ByVal Diary_SelectByVenueAndDateModel As Diary_SelectByVenueAndDateModel) As Diary_SelectByVenueAndDateViewModel
-		Dim NewItem As New Diary_SelectByVenueAndDateViewModel(Me, True) With {.ItemModel = Diary_SelectByVenueAndDateModel}
-		Return NewItem
+		Return New Diary_SelectByVenueAndDateViewModel(Me, True) With {.ItemModel = Diary_SelectByVenueAndDateModel}
 	End Function
 	Public Overrides Sub RefreshModifiedItem(ID As Guid)
 

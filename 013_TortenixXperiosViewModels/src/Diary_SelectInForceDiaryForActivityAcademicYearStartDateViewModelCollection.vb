@@ -82,8 +82,7 @@ Public Partial Class Diary_SelectInForceDiaryForActivityAcademicYearStartDateVie
     Public Shadows Function Add(Diary_SelectInForceDiaryForActivityAcademicYearStartDateModel As Diary_SelectInForceDiaryForActivityAcademicYearStartDateModel) As Diary_SelectInForceDiaryForActivityAcademicYearStartDateViewModel
         ' Shadows hides the base Add, so a call through a base-typed reference runs the base Add
         ' instead of this one.
-        Dim Diary_SelectInForceDiaryForActivityAcademicYearStartDateViewModel As New Diary_SelectInForceDiaryForActivityAcademicYearStartDateViewModel(Me, True) With {.ItemModel = Diary_SelectInForceDiaryForActivityAcademicYearStartDateModel}
-        Return Diary_SelectInForceDiaryForActivityAcademicYearStartDateViewModel
+        Return New Diary_SelectInForceDiaryForActivityAcademicYearStartDateViewModel(Me, True) With {.ItemModel = Diary_SelectInForceDiaryForActivityAcademicYearStartDateModel}
     End Function
 
 

@@ -38,8 +38,7 @@ Public Class Diary_SelectPupilAttendanceByActivityPlanYearViewModelCollection
     End Sub
 
     Public Overloads Function Add(Diary_SelectPupilAttendanceByActivityPlanYearModel As Diary_SelectPupilAttendanceByActivityPlanYearModel) As Diary_SelectPupilAttendanceByActivityPlanYearViewModel
-        Dim vm As New Diary_SelectPupilAttendanceByActivityPlanYearViewModel(Me, True) With {.ItemModel = Diary_SelectPupilAttendanceByActivityPlanYearModel}
-        Return vm
+        Return New Diary_SelectPupilAttendanceByActivityPlanYearViewModel(Me, True) With {.ItemModel = Diary_SelectPupilAttendanceByActivityPlanYearModel}
     End Function
     ''' <summary>
     ''' Loads the list before returning the reply unchanged, so callers can still check Success

@@ -74,8 +74,7 @@ Public Class Diary_SelectSchoolContactsByTeacherViewModelCollection
 
         ' This wraps a single model for display but, unlike LoadListAsync, does not call
         ' InitialiseDataloadAsync.
-        Dim newModelViewModel As New Diary_SelectSchoolContactsByTeacherViewModel(Me, True) With {.ItemModel = Diary_SelectSchoolContactsByTeacherModel}
-        Return newModelViewModel
+        Return New Diary_SelectSchoolContactsByTeacherViewModel(Me, True) With {.ItemModel = Diary_SelectSchoolContactsByTeacherModel}
 
     End Function
 

@@ -37,8 +37,7 @@ Public Class Diary_SelectUnconfirmedLessonsByTeacherViewModelCollection
   Public Overloads Function Add(Diary_SelectUnconfirmedLessonsByTeacherModel As Diary_SelectUnconfirmedLessonsByTeacherModel) As Diary_SelectUnconfirmedLessonsByTeacherViewModel
     ' The constructor called with Attach True already adds the new item to VmList and marks it
     ' attached, so callers must not add the returned view model to the list again.
-    Dim theViewMode As New Diary_SelectUnconfirmedLessonsByTeacherViewModel(Me, True) With {.ItemModel = Diary_SelectUnconfirmedLessonsByTeacherModel}
-    Return theViewMode
+    Return New Diary_SelectUnconfirmedLessonsByTeacherViewModel(Me, True) With {.ItemModel = Diary_SelectUnconfirmedLessonsByTeacherModel}
   End Function
 
   ''' <summary>

@@ -503,8 +503,7 @@ Partial Public Class EthnicGroupViewModel
     Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         Me.ID = ID ' set internal value
         ' The ID is stored first because the parameterless overload reads it.
-        Dim result = Await GetItemAsync(IncludeDependantsMask) ' call void based item get (as ethnic group has no external parent tables)
-        Return result
+        Return Await GetItemAsync(IncludeDependantsMask) ' call void based item get (as ethnic group has no external parent tables)
     End Function
 
     Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)

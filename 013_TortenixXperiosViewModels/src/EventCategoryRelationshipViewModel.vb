@@ -3250,13 +3250,11 @@ Partial Public Class EventCategoryRelationshipViewModel
         If ItemModel Is Nothing Then
             ' Passes a dependants mask of 0 and takes the key from the current
             ' ActivityCategoryRelationship value.
-            Dim RV As ServerReplyContext = Await GetItemAsync(0)
-            Return RV
+            Return Await GetItemAsync(0)
         Else
             ' A new reply context is returned without any server call, and the existing model
             ' is not compared with the stored record.
-            Dim RV As New ServerReplyContext
-            Return RV
+            Return New ServerReplyContext
         End If
 
     End Function
@@ -3280,8 +3278,7 @@ Partial Public Class EventCategoryRelationshipViewModel
         ' When no update is required, a new reply context is returned at once. No lookups are
         ' loaded, no server call is made, and ItemModel and Modified are left as they were.
         If Not (Await UpdateRequiredAsync()) Then
-            Dim SRC As New ServerReplyContext
-            Return SRC
+            Return New ServerReplyContext
         End If
         ' Only a standalone item loads its own lookups. The value stored is always True,
         ' because LoadLookupsAsync never returns False.
@@ -3422,8 +3419,7 @@ Partial Public Class EventCategoryRelationshipViewModel
     Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
         ' Nothing is fetched here. Task.FromResult completes at once, so the method returns a
         ' new reply context without any server call.
-        Dim RV As ServerReplyContext = Await Task.FromResult(New ServerReplyContext)
-        Return RV
+        Return Await Task.FromResult(New ServerReplyContext)
     End Function
 
     ''' <summary>
@@ -3433,8 +3429,7 @@ Partial Public Class EventCategoryRelationshipViewModel
     Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
         ' Called from GetItemAsync after ItemModel is replaced. It loads nothing and returns a
         ' new ServerReplyContext in its default state.
-        Dim RV As ServerReplyContext = Await Task.FromResult(New ServerReplyContext)
-        Return RV
+        Return Await Task.FromResult(New ServerReplyContext)
     End Function
 
     ''' <summary>

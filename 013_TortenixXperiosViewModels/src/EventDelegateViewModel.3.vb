@@ -1016,8 +1016,7 @@ Partial Public Class EventDelegateViewModel
     End Property
 
     Protected Friend Overrides Async Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput))
-        Dim ServerReply As New ServerObjectReplyContext(Of CalculationOutput)
-        Return ServerReply
+        Return New ServerObjectReplyContext(Of CalculationOutput)
     End Function
 
     Public Overrides Async Function EnsurePupilActivityItemLoadedAsync() As Task(Of ServerReplyContext)

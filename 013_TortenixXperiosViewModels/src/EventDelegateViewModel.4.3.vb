@@ -90,8 +90,7 @@ Partial Public Class EventDelegateViewModel
           If Not (LKEventDelegateViewModel Is Nothing) Then
             ' GetValue is keyed by the column name as a string, so renaming the column without
             ' changing this literal breaks the fallback read.
-            Dim R = LKEventDelegateViewModel.GetValue(Of Decimal)("Discount")
-            Return R
+            Return LKEventDelegateViewModel.GetValue(Of Decimal)("Discount")
           Else
             Return CDec(0)
           End If
@@ -215,8 +214,7 @@ Partial Public Class EventDelegateViewModel
           Return ItemModel.DiscountCodeAmt
         Else
           If Not (LKEventDelegateViewModel Is Nothing) Then
-            Dim R = LKEventDelegateViewModel.GetValue(Of Decimal)("DiscountCodeAmt")
-            Return R
+            Return LKEventDelegateViewModel.GetValue(Of Decimal)("DiscountCodeAmt")
           Else
             Return CDec(0)
           End If
@@ -460,8 +458,7 @@ Partial Public Class EventDelegateViewModel
           Return ItemModel.DiscountDsc
         Else
           If Not (LKEventDelegateViewModel Is Nothing) Then
-            Dim R = LKEventDelegateViewModel.GetValue(Of String)("DiscountDsc")
-            Return R
+            Return LKEventDelegateViewModel.GetValue(Of String)("DiscountDsc")
           Else
             Return Nothing
           End If
@@ -564,8 +561,7 @@ Partial Public Class EventDelegateViewModel
           If Not (LKEventDelegateViewModel Is Nothing) Then
             ' The lookup view model is read by the key "ID", not "EventDelegate". The key names
             ' passed to GetValue must match what that view model holds.
-            Dim R = LKEventDelegateViewModel.GetValue(Of Guid)("ID")
-            Return R
+            Return LKEventDelegateViewModel.GetValue(Of Guid)("ID")
           Else
             ' Nothing assigned to a Guid gives its default value, so this property never returns a
             ' null, unlike DiscountCodeID.
@@ -657,8 +653,7 @@ Partial Public Class EventDelegateViewModel
           Return ItemModel.EventID
         Else
           If Not (LKEventDelegateViewModel Is Nothing) Then
-            Dim R = LKEventDelegateViewModel.GetValue(Of Guid)("EventID")
-            Return R
+            Return LKEventDelegateViewModel.GetValue(Of Guid)("EventID")
           Else
             Return Nothing
           End If
@@ -757,8 +752,7 @@ Partial Public Class EventDelegateViewModel
           Return ItemModel.Experience
         Else
           If Not (LKEventDelegateViewModel Is Nothing) Then
-            Dim R = LKEventDelegateViewModel.GetValue(Of String)("Experience")
-            Return R
+            Return LKEventDelegateViewModel.GetValue(Of String)("Experience")
           Else
             Return Nothing
           End If
@@ -876,8 +870,7 @@ Partial Public Class EventDelegateViewModel
           Return ItemModel.Fee
         Else
           If Not (LKEventDelegateViewModel Is Nothing) Then
-            Dim R = LKEventDelegateViewModel.GetValue(Of Decimal)("Fee")
-            Return R
+            Return LKEventDelegateViewModel.GetValue(Of Decimal)("Fee")
           Else
             Return CDec(0)
           End If

@@ -45,8 +45,7 @@ Public Class EventDelegate_SelectByEventViewModelCollection : Inherits ListBaseV
 
 #Region "Shared Functions"
   Public Function Add(EventDelegate_SelectByEventModel As EventDelegate_SelectByEventModel) As EventDelegate_SelectByEventViewModel
-    Dim EventDelegate_SelectByEventViewModel = New EventDelegate_SelectByEventViewModel(Me, True) With {.ItemModel = EventDelegate_SelectByEventModel}
-    Return EventDelegate_SelectByEventViewModel
+    Return New EventDelegate_SelectByEventViewModel(Me, True) With {.ItemModel = EventDelegate_SelectByEventModel}
   End Function
 
 #End Region

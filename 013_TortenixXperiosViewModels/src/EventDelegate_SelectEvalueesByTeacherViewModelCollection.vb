@@ -10,8 +10,7 @@ Public Class EventDelegate_SelectEvalueesByTeacherViewModelCollection
 #Region "ListBaseViewModelCollectionOverrides"
 
     Public Overloads Function Add(EventDelegate_SelectEvalueesByTeacherModel As EventDelegate_SelectEvalueesByTeacherModel) As EventDelegate_SelectEvalueesByTeacherViewModel
-        Dim retVal As New EventDelegate_SelectEvalueesByTeacherViewModel(Me, True) With {.ItemModel = EventDelegate_SelectEvalueesByTeacherModel}
-        Return retVal
+        Return New EventDelegate_SelectEvalueesByTeacherViewModel(Me, True) With {.ItemModel = EventDelegate_SelectEvalueesByTeacherModel}
     End Function
 
     Public Sub New()

@@ -42,8 +42,7 @@ Partial Public Class Event_SelectMyEventsViewModelCollection
 
 		' The constructor already appends the item to VmList because Attach is True. ItemModel is
 		' assigned only after the constructor has run.
-		Dim Event_SelectMyEventsVm As New Event_SelectMyEventsViewModel(Me, True) With {.ItemModel = Event_SelectMyEventsModel}
-		Return Event_SelectMyEventsVm
+		Return New Event_SelectMyEventsViewModel(Me, True) With {.ItemModel = Event_SelectMyEventsModel}
 
 	End Function
 

@@ -355,8 +355,7 @@ Public Class ExamBoardGradeViewModel
 			Return New ServerReplyContext()
 		End If
 		
-		Dim SR As ServerReplyContext = Await GetItemAsync()
-		Return SR
+		Return Await GetItemAsync()
 	End Function
 
 #End Region
@@ -367,8 +366,7 @@ Public Class ExamBoardGradeViewModel
 	Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 		' The ID comes from the ExamBoardGrade property, so with no ItemModel it is the lookup
 		' row's "ID" value.
-		Dim SR As ServerReplyContext = Await GetItemAsync(ExamBoardGrade, IncludeDependantsMask)
-		Return SR
+		Return Await GetItemAsync(ExamBoardGrade, IncludeDependantsMask)
 	End Function
 
 	Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)

@@ -41,8 +41,7 @@ Partial Public Class ExamRecord_SelectByPupilViewModelCollection
 
 		' Attach True makes the constructor append the item to VmList. ItemModel is set after
 		' construction.
-		Dim ExamRecord_SelectByPupilVm As New ExamRecord_SelectByPupilViewModel(Me, True) With {.ItemModel = ExamRecord_SelectByPupilModel}
-		Return ExamRecord_SelectByPupilVm
+		Return New ExamRecord_SelectByPupilViewModel(Me, True) With {.ItemModel = ExamRecord_SelectByPupilModel}
 
 	End Function
 

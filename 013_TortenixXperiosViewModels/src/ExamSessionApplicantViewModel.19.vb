@@ -271,8 +271,7 @@ Partial Public Class ExamSessionApplicantViewModel
         CheckCalculationRequired(PropertyName)
     End Sub
     Protected Friend Overrides Async Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput))
-        Dim ServerReply As New ServerObjectReplyContext(Of CalculationOutput)
-        Return ServerReply
+        Return New ServerObjectReplyContext(Of CalculationOutput)
     End Function
     Private Sub PupilViewModelPropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
         Select Case e.PropertyName

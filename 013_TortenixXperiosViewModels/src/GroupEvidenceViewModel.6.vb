@@ -20,8 +20,7 @@ Partial Public Class GroupEvidenceViewModel
         ' Loads only when no item is held; otherwise returns an empty reply without contacting
         ' the server.
         If ItemModel Is Nothing Then
-            Dim getResult = Await GetItemAsync()
-            Return getResult
+            Return Await GetItemAsync()
         End If
         Return New ServerReplyContext()
     End Function

@@ -44,8 +44,7 @@ Public Class GroupMember_GetActiveTermsViewModelCollection
 	End Sub
 
 	Public Function Add(GroupMember_GetActiveTermsModel As GroupMember_GetActiveTermsModel) As GroupMember_GetActiveTermsViewModel
-		Dim tmpViewModel As New GroupMember_GetActiveTermsViewModel(Me, True) With {.ItemModel = GroupMember_GetActiveTermsModel}
-		Return tmpViewModel
+		Return New GroupMember_GetActiveTermsViewModel(Me, True) With {.ItemModel = GroupMember_GetActiveTermsModel}
 	End Function
 
 	Public Async Function GetItemsAsync(GroupMemberID As Guid, AcademicYearTerm As Guid) As Task(Of ServerModelListReplyContext(Of GroupMember_GetActiveTermsModel))

@@ -22,8 +22,7 @@ Partial Public Class GroupSubjectViewModel
 
     Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         ' The item's current GroupSubject value is the key to fetch.
-        Dim ServerReplyContext As ServerReplyContext = Await GetItemAsync(Me.GroupSubject, IncludeDependantsMask)
-        Return ServerReplyContext
+        Return Await GetItemAsync(Me.GroupSubject, IncludeDependantsMask)
     End Function
 
     Public Overrides Async Function GetItemAsync(ByVal ID As Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)

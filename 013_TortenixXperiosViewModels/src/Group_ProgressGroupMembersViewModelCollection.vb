@@ -35,8 +35,7 @@ Public Class Group_ProgressGroupMembersViewModelCollection
     End Sub
 
     Public Function Add(Group_ProgressGroupMembersModel As Group_ProgressGroupMembersModel) As Group_ProgressGroupMembersViewModel
-        Dim NewGroup_ProgressGroupMembersModel As New Group_ProgressGroupMembersViewModel(Me, True) With {.ItemModel = Group_ProgressGroupMembersModel}
-        Return NewGroup_ProgressGroupMembersModel
+        Return New Group_ProgressGroupMembersViewModel(Me, True) With {.ItemModel = Group_ProgressGroupMembersModel}
     End Function
 
     Public Async Function GetItemsAsync() As Task(Of ServerModelListReplyContext(Of Group_ProgressGroupMembersModel))

@@ -33,8 +33,7 @@ Public Class Group_SelectOnLineAvailabilityViewModelCollection
     Public Function Add(ByVal Group_SelectOnLineAvailabilityModel As Group_SelectOnLineAvailabilityModel) As Group_SelectOnLineAvailabilityViewModel
 
         ' Builds the entry from the given model and returns it to the caller.
-        Dim Group_SelectOnLineAvailabilityViewModel = New Group_SelectOnLineAvailabilityViewModel(Me, True) With {.ItemModel = Group_SelectOnLineAvailabilityModel}
-        Return Group_SelectOnLineAvailabilityViewModel
+        Return New Group_SelectOnLineAvailabilityViewModel(Me, True) With {.ItemModel = Group_SelectOnLineAvailabilityModel}
 
     End Function
 

@@ -53,8 +53,7 @@ Partial Public Class HireViewModel
         Get
             ' In design mode the lookup is never read, so the designer needs no loaded record.
             If Bootstrapper.IsDesignMode = True Then
-                Dim gValue As Guid = Guid.Parse("00000000-0000-0000-0000-000000000000")
-                Return gValue
+                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 ' The lookup is read once into a local, so the null test and the value read see
                 ' the same object and the lookup getter runs once per call.
@@ -224,8 +223,7 @@ Partial Public Class HireViewModel
     Public ReadOnly Property Term2InvoiceLineID_TransID As Guid
         Get
             If Bootstrapper.IsDesignMode = True Then
-                Dim gValue As Guid = Guid.Parse("00000000-0000-0000-0000-000000000000")
-                Return gValue
+                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim oParentVM As LKDLInvoiceLineViewModel = Me.Term2InvoiceLineID_DLInvoiceLineLK
                 If oParentVM Is Nothing = True Then
@@ -334,8 +332,7 @@ Partial Public Class HireViewModel
     Public ReadOnly Property Term2InvoiceLineID_VATCode As Guid
         Get
             If Bootstrapper.IsDesignMode = True Then
-                Dim gValue As Guid = Guid.Parse("00000000-0000-0000-0000-000000000000")
-                Return gValue
+                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim oParentVM As LKDLInvoiceLineViewModel = Me.Term2InvoiceLineID_DLInvoiceLineLK
                 If oParentVM Is Nothing = True Then
@@ -522,8 +519,7 @@ Partial Public Class HireViewModel
     Public ReadOnly Property Term2InvoiceLineID_Subsidy As Guid?
         Get
             If Bootstrapper.IsDesignMode = True Then
-                Dim gValue As Guid = Guid.Parse("00000000-0000-0000-0000-000000000000")
-                Return gValue
+                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim oParentVM As LKDLInvoiceLineViewModel = Me.Term2InvoiceLineID_DLInvoiceLineLK
                 If oParentVM Is Nothing = True Then
@@ -646,8 +642,7 @@ Partial Public Class HireViewModel
     Public ReadOnly Property Term2InvoiceLineID_SubsidyTransLineID As Guid?
         Get
             If Bootstrapper.IsDesignMode = True Then
-                Dim gValue As Guid = Guid.Parse("00000000-0000-0000-0000-000000000000")
-                Return gValue
+                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim oParentVM As LKDLInvoiceLineViewModel = Me.Term2InvoiceLineID_DLInvoiceLineLK
                 If oParentVM Is Nothing = True Then
@@ -700,8 +695,7 @@ Partial Public Class HireViewModel
     Public ReadOnly Property Term2InvoiceLineID_Bursary1 As Guid?
         Get
             If Bootstrapper.IsDesignMode = True Then
-                Dim gValue As Guid = Guid.Parse("00000000-0000-0000-0000-000000000000")
-                Return gValue
+                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim oParentVM As LKDLInvoiceLineViewModel = Me.Term2InvoiceLineID_DLInvoiceLineLK
                 If oParentVM Is Nothing = True Then
@@ -752,8 +746,7 @@ Partial Public Class HireViewModel
     Public ReadOnly Property Term2InvoiceLineID_Bursary2 As Guid?
         Get
             If Bootstrapper.IsDesignMode = True Then
-                Dim gValue As Guid = Guid.Parse("00000000-0000-0000-0000-000000000000")
-                Return gValue
+                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim oParentVM As LKDLInvoiceLineViewModel = Me.Term2InvoiceLineID_DLInvoiceLineLK
                 If oParentVM Is Nothing = True Then
@@ -937,8 +930,7 @@ Partial Public Class HireViewModel
     Public ReadOnly Property Term2InvoiceLineID_Remission As Guid?
         Get
             If Bootstrapper.IsDesignMode = True Then
-                Dim gValue As Guid = Guid.Parse("00000000-0000-0000-0000-000000000000")
-                Return gValue
+                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim oParentVM As LKDLInvoiceLineViewModel = Me.Term2InvoiceLineID_DLInvoiceLineLK
                 If oParentVM Is Nothing = True Then

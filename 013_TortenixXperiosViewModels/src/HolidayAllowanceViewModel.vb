@@ -2385,8 +2385,7 @@ Partial Public Class HolidayAllowanceViewModel
         If ItemModel Is Nothing Then
             ' Loads by the key that HolidayAllowance yields, which comes from the lookup row when
             ' there is no model. The dependants mask is 0.
-            Dim t = Await GetItemAsync(0)
-            Return t
+            Return Await GetItemAsync(0)
         End If
 
         ' An item that is already loaded is not fetched again. The caller gets a new, empty reply

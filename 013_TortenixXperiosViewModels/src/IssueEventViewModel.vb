@@ -3452,8 +3452,7 @@ Partial Public Class IssueEventViewModel
         ' When no update is required, a new default reply is returned and the current model is
         ' left as it is.
         If Await Me.UpdateRequiredAsync() = False Then
-            Dim TestRes As New ServerReplyContext
-            Return TestRes
+            Return New ServerReplyContext
 
         End If
 
