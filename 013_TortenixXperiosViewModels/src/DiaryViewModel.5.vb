@@ -43,7 +43,7 @@ Partial Public Class DiaryViewModel
                 ' PropertyModified can report what was replaced.
                 Dim Old_Value As Nullable(Of Guid) = ItemModel.SchoolID
                 Dim Update_Attached As Boolean = True
-                Dim Success As Boolean = CType(Me, Tortenix.Xperios.ViewModels.DiaryViewModel).ChangePropertyValue(ItemModel.SchoolID, value, "SchoolID")
+                Dim Success As Boolean = Me.ChangePropertyValue(ItemModel.SchoolID, value, "SchoolID")
 
                 ' The _Visible and lookup bindings are refreshed along with the value, because
                 ' edit-mode visibility and the lookup selection both follow SchoolID.
@@ -178,7 +178,7 @@ Partial Public Class DiaryViewModel
                 Dim Old_Value As Integer = ItemModel.SessionNo
 
                 Dim Update_Attached As Boolean = True
-                Dim Success As Boolean = CType(Me, Tortenix.Xperios.ViewModels.DiaryViewModel).ChangePropertyValue(ItemModel.SessionNo, value, "SessionNo")
+                Dim Success As Boolean = Me.ChangePropertyValue(ItemModel.SessionNo, value, "SessionNo")
 
                 ' Only SessionNo itself is re-raised here; no _Visible notification is sent
                 ' from this setter.
@@ -290,7 +290,7 @@ Partial Public Class DiaryViewModel
             If ItemModel IsNot Nothing Then
                 Dim Old_Value As Nullable(Of Date) = ItemModel.StartDateTime
                 Dim Update_Attached As Boolean = True
-                Dim Success As Boolean = CType(Me, Tortenix.Xperios.ViewModels.DiaryViewModel).ChangePropertyValue(ItemModel.StartDateTime, value, "StartDateTime")
+                Dim Success As Boolean = Me.ChangePropertyValue(ItemModel.StartDateTime, value, "StartDateTime")
 
                 If Success Then
                     RaisePropertyChanged("StartDateTime")
@@ -411,7 +411,7 @@ Partial Public Class DiaryViewModel
             If value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
                 Dim Old_Value As String = ItemModel.Subject
                 Dim Update_Attached As Boolean = True
-                Dim Success As Boolean = CType(Me, Tortenix.Xperios.ViewModels.DiaryViewModel).ChangePropertyValue(ItemModel.Subject, value, "Subject")
+                Dim Success As Boolean = Me.ChangePropertyValue(ItemModel.Subject, value, "Subject")
 
                 If Success Then
                     RaisePropertyChanged("Subject")
@@ -503,7 +503,7 @@ Partial Public Class DiaryViewModel
             If value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
                 Dim Old_Value As String = ItemModel.SubLocation
                 Dim Update_Attached As Boolean = True
-                Dim Success As Boolean = CType(Me, Tortenix.Xperios.ViewModels.DiaryViewModel).ChangePropertyValue(ItemModel.SubLocation, value, "SubLocation")
+                Dim Success As Boolean = Me.ChangePropertyValue(ItemModel.SubLocation, value, "SubLocation")
 
                 If Success Then
                     RaisePropertyChanged("SubLocation")
@@ -598,7 +598,7 @@ Partial Public Class DiaryViewModel
             If ItemModel IsNot Nothing Then
                 Dim Old_Value As Nullable(Of Guid) = ItemModel.TaskResult
                 Dim Update_Attached As Boolean = True
-                Dim Success As Boolean = CType(Me, Tortenix.Xperios.ViewModels.DiaryViewModel).ChangePropertyValue(ItemModel.TaskResult, value, "TaskResult")
+                Dim Success As Boolean = Me.ChangePropertyValue(ItemModel.TaskResult, value, "TaskResult")
 
                 ' The lookup binding is re-raised so the displayed Task Result follows the
                 ' stored key.
@@ -733,7 +733,7 @@ Partial Public Class DiaryViewModel
             If ItemModel IsNot Nothing Then
                 Dim Old_Value As Nullable(Of Guid) = ItemModel.TeacherContract
                 Dim Update_Attached As Boolean = True
-                Dim Success As Boolean = CType(Me, Tortenix.Xperios.ViewModels.DiaryViewModel).ChangePropertyValue(ItemModel.TeacherContract, value, "TeacherContract")
+                Dim Success As Boolean = Me.ChangePropertyValue(ItemModel.TeacherContract, value, "TeacherContract")
 
                 If Success Then
                     RaisePropertyChanged("TeacherContract")
@@ -858,7 +858,7 @@ Partial Public Class DiaryViewModel
             If ItemModel IsNot Nothing Then
                 Dim Old_Value As Nullable(Of Guid) = ItemModel.TeacherID
                 Dim Update_Attached As Boolean = True
-                Dim Success As Boolean = CType(Me, Tortenix.Xperios.ViewModels.DiaryViewModel).ChangePropertyValue(ItemModel.TeacherID, value, "TeacherID")
+                Dim Success As Boolean = Me.ChangePropertyValue(ItemModel.TeacherID, value, "TeacherID")
 
                 If Success Then
                     RaisePropertyChanged("TeacherID")
@@ -978,7 +978,7 @@ Partial Public Class DiaryViewModel
             If value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
                 Dim Old_Value As String = ItemModel.TeachingGroup
                 Dim Update_Attached As Boolean = True
-                Dim Success As Boolean = CType(Me, Tortenix.Xperios.ViewModels.DiaryViewModel).ChangePropertyValue(ItemModel.TeachingGroup, value, "TeachingGroup")
+                Dim Success As Boolean = Me.ChangePropertyValue(ItemModel.TeachingGroup, value, "TeachingGroup")
 
                 If Success Then
                     RaisePropertyChanged("TeachingGroup")
@@ -1072,7 +1072,7 @@ Partial Public Class DiaryViewModel
             If ItemModel IsNot Nothing Then
                 Dim Old_Value As Integer = ItemModel.TravelAllowance
                 Dim Update_Attached As Boolean = True
-                Dim Success As Boolean = CType(Me, Tortenix.Xperios.ViewModels.DiaryViewModel).ChangePropertyValue(ItemModel.TravelAllowance, value, "TravelAllowance")
+                Dim Success As Boolean = Me.ChangePropertyValue(ItemModel.TravelAllowance, value, "TravelAllowance")
 
                 If Success Then
                     RaisePropertyChanged("TravelAllowance")
