@@ -952,7 +952,7 @@ Partial Public Class DLInvoiceLineViewModel
                 Return 1
             ElseIf Me.ItemModel IsNot Nothing Then
                 ' The item model takes precedence over the lookup as the source of the value.
-                Return DirectCast(Me.ItemModel, DLInvoiceLineModel).VATValue
+                Return Me.ItemModel.VATValue
             ElseIf Me.LKDLInvoiceLineViewModel IsNot Nothing Then
                 ' Used only when there is no item model. The value is read by property name from
                 ' the lookup view model.
@@ -971,8 +971,8 @@ Partial Public Class DLInvoiceLineViewModel
 
             ' The old value is captured before the change so that PropertyModified can compare it
             ' with the new one.
-            Dim oldValue As Decimal = DirectCast(Me.ItemModel, DLInvoiceLineModel).VATValue 'Store old data
-            Dim VMValueHasChanged As Boolean = Me.ChangePropertyValue(DirectCast(Me.ItemModel, DLInvoiceLineModel).VATValue, value, NameOf(VATValue)) 'Copy changes to the model (VMValueHasChanged is set of the viewmodels value is different)
+            Dim oldValue As Decimal = Me.ItemModel.VATValue 'Store old data
+            Dim VMValueHasChanged As Boolean = Me.ChangePropertyValue(Me.ItemModel.VATValue, value, NameOf(VATValue)) 'Copy changes to the model (VMValueHasChanged is set of the viewmodels value is different)
 
             ' Change notifications for VATValue and its formatted text are raised only when the
             ' value actually differs.

@@ -410,7 +410,7 @@ Partial Public Class DLRefundViewModel
 
         ' When the same TransID is already loaded, it is reused. Otherwise a new lookup view model
         ' replaces the old one and supplies the model.
-        If ItemModel IsNot Nothing AndAlso CType(ItemModel, DLRefundModel).TransID = ID Then
+        If ItemModel IsNot Nothing AndAlso ItemModel.TransID = ID Then
             'already loaded
         Else
             LKViewModel = New LKDLRefundViewModel

@@ -56,11 +56,11 @@ Partial Public Class DiaryViewModel
                 ' so assigning the current value again still marks the record dirty.
                 ItemModel.MarkAsModified()
                 ' Whenever Attached is True, ParentCollection must be a
-                ' DiaryViewModelCollection, or the CType below throws InvalidCastException.
+                ' DiaryViewModelCollection, or reading ParentCollection throws InvalidCastException.
                 If Me.Attached Then
 
                     If Update_Attached Then
-                        CType(ParentCollection, DiaryViewModelCollection).Modified = True
+                        ParentCollection.Modified = True
                     End If
                 End If
                 Me.Modified = True
@@ -189,7 +189,7 @@ Partial Public Class DiaryViewModel
                 If Me.Attached Then
 
                     If Update_Attached Then
-                        CType(ParentCollection, DiaryViewModelCollection).Modified = True
+                        ParentCollection.Modified = True
                     End If
                 End If
                 Me.Modified = True
@@ -303,7 +303,7 @@ Partial Public Class DiaryViewModel
                 If Me.Attached Then
 
                     If Update_Attached Then
-                        CType(ParentCollection, DiaryViewModelCollection).Modified = True
+                        ParentCollection.Modified = True
                     End If
                 End If
                 Me.Modified = True
@@ -420,7 +420,7 @@ Partial Public Class DiaryViewModel
                 If Me.Attached Then
 
                     If Update_Attached Then
-                        CType(ParentCollection, DiaryViewModelCollection).Modified = True
+                        ParentCollection.Modified = True
                     End If
                 End If
                 Me.Modified = True
@@ -512,7 +512,7 @@ Partial Public Class DiaryViewModel
                 If Me.Attached Then
 
                     If Update_Attached Then
-                        CType(ParentCollection, DiaryViewModelCollection).Modified = True
+                        ParentCollection.Modified = True
                     End If
                 End If
                 Me.Modified = True
@@ -611,7 +611,7 @@ Partial Public Class DiaryViewModel
                 If Me.Attached Then
 
                     If Update_Attached Then
-                        CType(ParentCollection, DiaryViewModelCollection).Modified = True
+                        ParentCollection.Modified = True
                     End If
                 End If
                 Me.Modified = True
@@ -744,7 +744,7 @@ Partial Public Class DiaryViewModel
                 If Me.Attached Then
 
                     If Update_Attached Then
-                        CType(ParentCollection, DiaryViewModelCollection).Modified = True
+                        ParentCollection.Modified = True
                     End If
                 End If
                 Me.Modified = True
@@ -869,7 +869,7 @@ Partial Public Class DiaryViewModel
                 If Me.Attached Then
 
                     If Update_Attached Then
-                        CType(ParentCollection, DiaryViewModelCollection).Modified = True
+                        ParentCollection.Modified = True
                     End If
                 End If
                 Me.Modified = True
@@ -987,7 +987,7 @@ Partial Public Class DiaryViewModel
                 If Me.Attached Then
 
                     If Update_Attached Then
-                        CType(ParentCollection, DiaryViewModelCollection).Modified = True
+                        ParentCollection.Modified = True
                     End If
                 End If
                 Me.Modified = True
@@ -1083,7 +1083,7 @@ Partial Public Class DiaryViewModel
                 If Me.Attached Then
 
                     If Update_Attached Then
-                        CType(ParentCollection, DiaryViewModelCollection).Modified = True
+                        ParentCollection.Modified = True
                     End If
                 End If
                 Me.Modified = True

@@ -29,9 +29,8 @@ Partial Public Class ExamRecordViewModel
             End If
 
             ' The null-conditional makes the whole expression Nothing when the lookup is Nothing,
-            ' so the date reads as unset. A lookup of any other type makes CType throw rather than
-            ' return Nothing.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.InviteAuditionSent
+            ' so the date reads as unset.
+            Return GroupMemberID_GroupMemberLK?.InviteAuditionSent
         End Get
     End Property
     ReadOnly Property GroupMemberID_InviteAuditionSent_Formatted As String
@@ -120,7 +119,7 @@ Partial Public Class ExamRecordViewModel
 
             ' Nothing when no lookup is loaded, which the View-mode visibility test reads as
             ' unset.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.InviteAuditionApplicant
+            Return GroupMemberID_GroupMemberLK?.InviteAuditionApplicant
         End Get
     End Property
 
@@ -183,7 +182,7 @@ Partial Public Class ExamRecordViewModel
                 Return CDate("01-Jan-2000")
             End If
 
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.AuditionApprovedDate
+            Return GroupMemberID_GroupMemberLK?.AuditionApprovedDate
         End Get
     End Property
     ReadOnly Property GroupMemberID_AuditionApprovedDate_Formatted As String
@@ -261,7 +260,7 @@ Partial Public Class ExamRecordViewModel
 
             ' Nothing when no group member lookup is loaded; the visibility check above treats
             ' that the same as an empty string.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Tags
+            Return GroupMemberID_GroupMemberLK?.Tags
         End Get
     End Property
 
@@ -322,7 +321,7 @@ Partial Public Class ExamRecordViewModel
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.AcademicYear
+            Return GroupMemberID_GroupMemberLK?.AcademicYear
         End Get
     End Property
 
@@ -383,7 +382,7 @@ Partial Public Class ExamRecordViewModel
                 Return CDate("01-Jan-2000")
             End If
 
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.OfferDate
+            Return GroupMemberID_GroupMemberLK?.OfferDate
         End Get
     End Property
     ReadOnly Property GroupMemberID_OfferDate_Formatted As String
@@ -457,7 +456,7 @@ Partial Public Class ExamRecordViewModel
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Term1InvoiceLineID
+            Return GroupMemberID_GroupMemberLK?.Term1InvoiceLineID
         End Get
     End Property
 
@@ -520,7 +519,7 @@ Partial Public Class ExamRecordViewModel
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Term2InvoiceLineID
+            Return GroupMemberID_GroupMemberLK?.Term2InvoiceLineID
         End Get
     End Property
 
@@ -579,7 +578,7 @@ Partial Public Class ExamRecordViewModel
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Term3InvoiceLineID
+            Return GroupMemberID_GroupMemberLK?.Term3InvoiceLineID
         End Get
     End Property
 
@@ -638,7 +637,7 @@ Partial Public Class ExamRecordViewModel
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Term4InvoiceLineID
+            Return GroupMemberID_GroupMemberLK?.Term4InvoiceLineID
         End Get
     End Property
 
@@ -697,7 +696,7 @@ Partial Public Class ExamRecordViewModel
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Term5InvoiceLineID
+            Return GroupMemberID_GroupMemberLK?.Term5InvoiceLineID
         End Get
     End Property
 
@@ -758,7 +757,7 @@ Partial Public Class ExamRecordViewModel
 
             ' Nothing when no lookup is loaded, which the View-mode test above reads as no line
             ' for term 6.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.Term6InvoiceLineID
+            Return GroupMemberID_GroupMemberLK?.Term6InvoiceLineID
         End Get
     End Property
 
@@ -818,7 +817,7 @@ Partial Public Class ExamRecordViewModel
             End If
 
             ' Read through the same lookup as the nullable fields, but returned as a plain Guid.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.VATCode
+            Return GroupMemberID_GroupMemberLK?.VATCode
         End Get
     End Property
 
@@ -874,7 +873,7 @@ Partial Public Class ExamRecordViewModel
 
             ' GroupDsc belongs to tblGroup but is still reached through the group member lookup,
             ' so it is Nothing whenever that lookup is.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.GroupDsc
+            Return GroupMemberID_GroupMemberLK?.GroupDsc
         End Get
     End Property
 
@@ -935,7 +934,7 @@ Partial Public Class ExamRecordViewModel
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.ServiceType
+            Return GroupMemberID_GroupMemberLK?.ServiceType
         End Get
     End Property
 
@@ -992,7 +991,7 @@ Partial Public Class ExamRecordViewModel
 
             ' Comes from tblServiceType via the group member lookup, so it is Nothing whenever
             ' that lookup is absent.
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.ServiceTypeDsc
+            Return GroupMemberID_GroupMemberLK?.ServiceTypeDsc
         End Get
     End Property
 
@@ -1055,7 +1054,7 @@ Partial Public Class ExamRecordViewModel
                 Return 1
             End If
 
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.ServiceTypeCategory
+            Return GroupMemberID_GroupMemberLK?.ServiceTypeCategory
         End Get
     End Property
 
@@ -1109,7 +1108,7 @@ Partial Public Class ExamRecordViewModel
                 Return False
             End If
 
-            Return CType(GroupMemberID_GroupMemberLK, LKGroupMemberViewModel)?.UseOfferProcess
+            Return GroupMemberID_GroupMemberLK?.UseOfferProcess
         End Get
     End Property
 

@@ -57,8 +57,8 @@ Partial Public Class HireViewModel
       ' modified.
       If ItemModel IsNot Nothing Then
         ' This is read before ChangePropertyValue so PropertyModified receives the prior value.
-        Dim _OldValue = CType(ItemModel, HireModel).Bursary1
-        Dim _Changed As Boolean = Me.ChangePropertyValue(Of System.Nullable(Of Guid))(CType(ItemModel, HireModel).Bursary1, value, "Bursary1")
+        Dim _OldValue = ItemModel.Bursary1
+        Dim _Changed As Boolean = Me.ChangePropertyValue(Of System.Nullable(Of Guid))(ItemModel.Bursary1, value, "Bursary1")
         ' Dependents are raised only on a real change. Bursary1_Visible is included because its
         ' KeepCurrentValue rule reads HasValue.
         If _Changed Then Me.RaisePropertyChanged("Bursary1") : Me.RaisePropertyChanged("Bursary1_Visible") : Me.RaisePropertyChanged("Bursary1_Bursary1LK")
@@ -166,8 +166,8 @@ Partial Public Class HireViewModel
     End Get
     Set(value As Decimal)
       If ItemModel IsNot Nothing Then
-        Dim _OldValue = CType(ItemModel, HireModel).Bursary1Amt
-        Dim _Changed As Boolean = Me.ChangePropertyValue(Of Decimal)(CType(ItemModel, HireModel).Bursary1Amt, value, "Bursary1Amt")
+        Dim _OldValue = ItemModel.Bursary1Amt
+        Dim _Changed As Boolean = Me.ChangePropertyValue(Of Decimal)(ItemModel.Bursary1Amt, value, "Bursary1Amt")
         ' Bursary1Amt_Formatted is raised with the amount so the display string stays in step.
         If _Changed Then Me.RaisePropertyChanged("Bursary1Amt") : Me.RaisePropertyChanged("Bursary1Amt_Formatted")
         ItemModel.MarkAsModified()
@@ -227,8 +227,8 @@ Partial Public Class HireViewModel
     End Get
     Set(value As System.Nullable(Of Guid))
       If ItemModel IsNot Nothing Then
-        Dim _OldValue = CType(ItemModel, HireModel).Bursary2
-        Dim _Changed As Boolean = Me.ChangePropertyValue(Of System.Nullable(Of Guid))(CType(ItemModel, HireModel).Bursary2, value, "Bursary2")
+        Dim _OldValue = ItemModel.Bursary2
+        Dim _Changed As Boolean = Me.ChangePropertyValue(Of System.Nullable(Of Guid))(ItemModel.Bursary2, value, "Bursary2")
         ' Bursary2_Visible is raised because its KeepCurrentValue rule reads HasValue.
         If _Changed Then Me.RaisePropertyChanged("Bursary2") : Me.RaisePropertyChanged("Bursary2_Visible") : Me.RaisePropertyChanged("Bursary2_Bursary2LK")
         ItemModel.MarkAsModified()
@@ -320,8 +320,8 @@ Partial Public Class HireViewModel
     End Get
     Set(value As Decimal)
       If ItemModel IsNot Nothing Then
-        Dim _OldValue = CType(ItemModel, HireModel).Bursary2Amt
-        Dim _Changed As Boolean = Me.ChangePropertyValue(Of Decimal)(CType(ItemModel, HireModel).Bursary2Amt, value, "Bursary2Amt")
+        Dim _OldValue = ItemModel.Bursary2Amt
+        Dim _Changed As Boolean = Me.ChangePropertyValue(Of Decimal)(ItemModel.Bursary2Amt, value, "Bursary2Amt")
         If _Changed Then Me.RaisePropertyChanged("Bursary2Amt") : Me.RaisePropertyChanged("Bursary2Amt_Formatted")
         ItemModel.MarkAsModified()
         If Me.Attached Then ParentCollection.Modified = True
@@ -378,8 +378,8 @@ Partial Public Class HireViewModel
     End Get
     Set(value As System.Nullable(Of Guid))
       If ItemModel IsNot Nothing Then
-        Dim _OldValue = CType(ItemModel, HireModel).Debtor
-        Dim _Changed As Boolean = Me.ChangePropertyValue(Of System.Nullable(Of Guid))(CType(ItemModel, HireModel).Debtor, value, "Debtor")
+        Dim _OldValue = ItemModel.Debtor
+        Dim _Changed As Boolean = Me.ChangePropertyValue(Of System.Nullable(Of Guid))(ItemModel.Debtor, value, "Debtor")
         ' Debtor_Visible is raised because its KeepCurrentValue rule reads HasValue.
         If _Changed Then Me.RaisePropertyChanged("Debtor") : Me.RaisePropertyChanged("Debtor_Visible") : Me.RaisePropertyChanged("Debtor_DebtorLK")
         ItemModel.MarkAsModified()
@@ -460,8 +460,8 @@ Partial Public Class HireViewModel
     End Get
     Set(value As Decimal)
       If ItemModel IsNot Nothing Then
-        Dim _OldValue = CType(ItemModel, HireModel).DeliveryAmt
-        Dim _Changed As Boolean = Me.ChangePropertyValue(Of Decimal)(CType(ItemModel, HireModel).DeliveryAmt, value, "DeliveryAmt")
+        Dim _OldValue = ItemModel.DeliveryAmt
+        Dim _Changed As Boolean = Me.ChangePropertyValue(Of Decimal)(ItemModel.DeliveryAmt, value, "DeliveryAmt")
         ' DeliveryAmt_Formatted is raised with the amount so the display string stays in step.
         If _Changed Then Me.RaisePropertyChanged("DeliveryAmt") : Me.RaisePropertyChanged("DeliveryAmt_Formatted")
         ItemModel.MarkAsModified()

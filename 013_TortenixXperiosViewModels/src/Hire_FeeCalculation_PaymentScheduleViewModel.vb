@@ -89,15 +89,15 @@ Public Class Hire_FeeCalculation_PaymentScheduleViewModel
             If Bootstrapper.IsDesignMode Then Return 1
             ' Returning Nothing from a Decimal property yields 0, so a missing model reads as
             ' a zero amount and also hides the field in View mode.
-            If CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel) Is Nothing Then Return Nothing
-            Return CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel).Amount
+            If ItemModel Is Nothing Then Return Nothing
+            Return ItemModel.Amount
         End Get
         Set(value As Decimal)
             ' Setting a value with no model is silently dropped and raises no notification.
-            If CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel) Is Nothing Then Exit Property
+            If ItemModel Is Nothing Then Exit Property
             ' Amount_Formatted is derived from Amount, so it must be raised with it. Any new
             ' property derived from Amount needs its own notification here.
-            If (ChangePropertyValue(CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel).Amount, value, "Amount") = True) Then
+            If (ChangePropertyValue(ItemModel.Amount, value, "Amount") = True) Then
                 RaisePropertyChanged("Amount")
                 RaisePropertyChanged("Amount_Formatted")
             End If
@@ -173,14 +173,14 @@ Public Class Hire_FeeCalculation_PaymentScheduleViewModel
     Public Property Debtor As System.Nullable(Of System.Guid)
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            If CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel) Is Nothing Then Return Nothing
+            If ItemModel Is Nothing Then Return Nothing
             ' Both branches give the model's value, so a debtor without a value comes back as
             ' an empty Nullable rather than a default Guid.
-            Return If(CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel).Debtor.HasValue, CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel).Debtor, Nothing)
+            Return If(ItemModel.Debtor.HasValue, ItemModel.Debtor, Nothing)
         End Get
         Set(value As System.Nullable(Of System.Guid))
-            If CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel) Is Nothing Then Exit Property
-            If (ChangePropertyValue(CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel).Debtor, value, "Debtor") = True) Then
+            If ItemModel Is Nothing Then Exit Property
+            If (ChangePropertyValue(ItemModel.Debtor, value, "Debtor") = True) Then
                 RaisePropertyChanged("Debtor")
             End If
         End Set
@@ -250,16 +250,16 @@ Public Class Hire_FeeCalculation_PaymentScheduleViewModel
     Public Property InstallmentOption As String
         Get
             If Bootstrapper.IsDesignMode Then Return "(InstallmentOption Value)"
-            If CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel) Is Nothing Then Return Nothing
-            Return CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel).InstallmentOption
+            If ItemModel Is Nothing Then Return Nothing
+            Return ItemModel.InstallmentOption
         End Get
         Set(value As String)
             ' Nothing is ignored, so this setter can never clear the option to Nothing, while
             ' an empty string does pass through. The editor attribute limits the value to one
             ' character.
             If value Is Nothing Then Exit Property
-            If CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel) Is Nothing Then Exit Property
-            If (ChangePropertyValue(CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel).InstallmentOption, value, "InstallmentOption") = True) Then
+            If ItemModel Is Nothing Then Exit Property
+            If (ChangePropertyValue(ItemModel.InstallmentOption, value, "InstallmentOption") = True) Then
                 RaisePropertyChanged("InstallmentOption")
             End If
         End Set
@@ -329,12 +329,12 @@ Public Class Hire_FeeCalculation_PaymentScheduleViewModel
     Public Property PaymentSchedule As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            If CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel) Is Nothing Then Return Nothing
-            Return CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel).PaymentSchedule
+            If ItemModel Is Nothing Then Return Nothing
+            Return ItemModel.PaymentSchedule
         End Get
         Set(value As Guid)
-            If CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel) Is Nothing Then Exit Property
-            If (ChangePropertyValue(CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel).PaymentSchedule, value, "PaymentSchedule") = True) Then
+            If ItemModel Is Nothing Then Exit Property
+            If (ChangePropertyValue(ItemModel.PaymentSchedule, value, "PaymentSchedule") = True) Then
                 RaisePropertyChanged("PaymentSchedule")
             End If
         End Set
@@ -420,13 +420,13 @@ Public Class Hire_FeeCalculation_PaymentScheduleViewModel
             ' Date.MinValue is the same value as the #12:00:00 AM# literal tested in
             ' ScheduleDate_Visible, so a missing model counts as no date and hides the field
             ' in View mode.
-            If CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel) Is Nothing Then Return Date.MinValue
-            Return CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel).ScheduleDate
+            If ItemModel Is Nothing Then Return Date.MinValue
+            Return ItemModel.ScheduleDate
         End Get
         Set(value As Date)
-            If CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel) Is Nothing Then Exit Property
+            If ItemModel Is Nothing Then Exit Property
             ' ScheduleDate_Formatted is derived from ScheduleDate and must be raised with it.
-            If (ChangePropertyValue(CType(ItemModel, Hire_FeeCalculation_PaymentScheduleModel).ScheduleDate, value, "ScheduleDate") = True) Then
+            If (ChangePropertyValue(ItemModel.ScheduleDate, value, "ScheduleDate") = True) Then
                 RaisePropertyChanged("ScheduleDate")
                 RaisePropertyChanged("ScheduleDate_Formatted")
             End If

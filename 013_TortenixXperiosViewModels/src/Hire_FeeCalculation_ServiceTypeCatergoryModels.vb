@@ -118,14 +118,14 @@ Public Class Hire_FeeCalculation_ServiceTypeCategoryViewModel
     Public Property Debtor As System.Nullable(Of System.Guid)
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            If CType(ItemModel, Hire_FeeCalculation_ServiceTypeCategoryModel) Is Nothing Then Return Nothing
+            If ItemModel Is Nothing Then Return Nothing
             ' Both branches give the model's value, so a missing debtor is returned as an
             ' empty Nullable.
-            Return If(CType(ItemModel, Hire_FeeCalculation_ServiceTypeCategoryModel).Debtor.HasValue, CType(ItemModel, Hire_FeeCalculation_ServiceTypeCategoryModel).Debtor, Nothing)
+            Return If(ItemModel.Debtor.HasValue, ItemModel.Debtor, Nothing)
         End Get
         Set(value As System.Nullable(Of System.Guid))
-            If CType(ItemModel, Hire_FeeCalculation_ServiceTypeCategoryModel) Is Nothing Then Exit Property
-            If (ChangePropertyValue(CType(ItemModel, Hire_FeeCalculation_ServiceTypeCategoryModel).Debtor, value, "Debtor") = True) Then
+            If ItemModel Is Nothing Then Exit Property
+            If (ChangePropertyValue(ItemModel.Debtor, value, "Debtor") = True) Then
                 RaisePropertyChanged("Debtor")
             End If
         End Set
@@ -199,12 +199,12 @@ Public Class Hire_FeeCalculation_ServiceTypeCategoryViewModel
             If Bootstrapper.IsDesignMode Then Return 1
             ' Returning Nothing from an Integer property yields 0, so a missing model reads as
             ' no activities and hides the field in View mode.
-            If CType(ItemModel, Hire_FeeCalculation_ServiceTypeCategoryModel) Is Nothing Then Return Nothing
-            Return CType(ItemModel, Hire_FeeCalculation_ServiceTypeCategoryModel).NoOfActivity
+            If ItemModel Is Nothing Then Return Nothing
+            Return ItemModel.NoOfActivity
         End Get
         Set(value As Integer)
-            If CType(ItemModel, Hire_FeeCalculation_ServiceTypeCategoryModel) Is Nothing Then Exit Property
-            If (ChangePropertyValue(CType(ItemModel, Hire_FeeCalculation_ServiceTypeCategoryModel).NoOfActivity, value, "NoOfActivity") = True) Then
+            If ItemModel Is Nothing Then Exit Property
+            If (ChangePropertyValue(ItemModel.NoOfActivity, value, "NoOfActivity") = True) Then
                 RaisePropertyChanged("NoOfActivity")
             End If
         End Set
@@ -275,12 +275,12 @@ Public Class Hire_FeeCalculation_ServiceTypeCategoryViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return 1
             ' Returning Nothing from a Byte property yields 0.
-            If CType(ItemModel, Hire_FeeCalculation_ServiceTypeCategoryModel) Is Nothing Then Return Nothing
-            Return CType(ItemModel, Hire_FeeCalculation_ServiceTypeCategoryModel).ServiceTypeCategory
+            If ItemModel Is Nothing Then Return Nothing
+            Return ItemModel.ServiceTypeCategory
         End Get
         Set(value As Byte)
-            If CType(ItemModel, Hire_FeeCalculation_ServiceTypeCategoryModel) Is Nothing Then Exit Property
-            If (ChangePropertyValue(CType(ItemModel, Hire_FeeCalculation_ServiceTypeCategoryModel).ServiceTypeCategory, value, "ServiceTypeCategory") = True) Then
+            If ItemModel Is Nothing Then Exit Property
+            If (ChangePropertyValue(ItemModel.ServiceTypeCategory, value, "ServiceTypeCategory") = True) Then
                 RaisePropertyChanged("ServiceTypeCategory")
             End If
         End Set
