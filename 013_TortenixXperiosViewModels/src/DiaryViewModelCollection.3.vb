@@ -24,9 +24,8 @@ Inherits ListBaseViewModelCollection(Of DiaryViewModel)
             If Reply.Success = False Then Return Reply.ToServerReplyContext()
             For Each Model As LKDiaryModel In Reply.ModelList
                 ' Duplicates are skipped only when appending, matched on DiaryID. Each check
-                ' scans the whole list, and DirectCast throws if a list item is not a
-                ' DiaryViewModel.
-                If ClearList = False AndAlso Me.VmList.Any(Function(Vm) DirectCast(Vm, DiaryViewModel).DiaryID = Model.DiaryID) Then Continue For
+                ' scans the whole list.
+                If ClearList = False AndAlso Me.VmList.Any(Function(Vm) Vm.DiaryID = Model.DiaryID) Then Continue For
                 ' Entries are loaded one at a time, each awaited before the next starts.
                 Await New DiaryViewModel(Me, True, Nothing, New LKDiaryViewModel With {.LKDiaryModel = Model}, False).InitialiseDataloadAsync
             Next
@@ -45,7 +44,7 @@ Inherits ListBaseViewModelCollection(Of DiaryViewModel)
             Dim Reply As ServerLKModelListReplyContext(Of LKDiaryModel) = Await P.DiaryLookupByAssessmentAsync(Assessment)
             If Reply.Success = False Then Return Reply.ToServerReplyContext()
             For Each Model As LKDiaryModel In Reply.ModelList
-                If ClearList = False AndAlso Me.VmList.Any(Function(Vm) DirectCast(Vm, DiaryViewModel).DiaryID = Model.DiaryID) Then Continue For
+                If ClearList = False AndAlso Me.VmList.Any(Function(Vm) Vm.DiaryID = Model.DiaryID) Then Continue For
                 Await New DiaryViewModel(Me, True, Nothing, New LKDiaryViewModel With {.LKDiaryModel = Model}, False).InitialiseDataloadAsync
             Next
         End Using
@@ -63,7 +62,7 @@ Inherits ListBaseViewModelCollection(Of DiaryViewModel)
             Dim Reply As ServerLKModelListReplyContext(Of LKDiaryModel) = Await P.DiaryLookupByCentreIDAsync(CentreID)
             If Reply.Success = False Then Return Reply.ToServerReplyContext()
             For Each Model As LKDiaryModel In Reply.ModelList
-                If ClearList = False AndAlso Me.VmList.Any(Function(Vm) DirectCast(Vm, DiaryViewModel).DiaryID = Model.DiaryID) Then Continue For
+                If ClearList = False AndAlso Me.VmList.Any(Function(Vm) Vm.DiaryID = Model.DiaryID) Then Continue For
                 Await New DiaryViewModel(Me, True, Nothing, New LKDiaryViewModel With {.LKDiaryModel = Model}, False).InitialiseDataloadAsync
             Next
         End Using
@@ -81,7 +80,7 @@ Inherits ListBaseViewModelCollection(Of DiaryViewModel)
             Dim Reply As ServerLKModelListReplyContext(Of LKDiaryModel) = Await P.DiaryLookupByConsultationEventBookingAsync(ConsultationEventBooking)
             If Reply.Success = False Then Return Reply.ToServerReplyContext()
             For Each Model As LKDiaryModel In Reply.ModelList
-                If ClearList = False AndAlso Me.VmList.Any(Function(Vm) DirectCast(Vm, DiaryViewModel).DiaryID = Model.DiaryID) Then Continue For
+                If ClearList = False AndAlso Me.VmList.Any(Function(Vm) Vm.DiaryID = Model.DiaryID) Then Continue For
                 Await New DiaryViewModel(Me, True, Nothing, New LKDiaryViewModel With {.LKDiaryModel = Model}, False).InitialiseDataloadAsync
             Next
         End Using
