@@ -530,7 +530,7 @@ Partial Public Class DiscountCodeViewModel
     Public Overrides Sub SetParentExtractViewModel(ParentExtractViewModel As IRecordCardBaseViewModel)
         ' Runtime cast: Nothing passes through, and any view model that is not a
         ' DiscountCodeViewModel raises InvalidCastException.
-        Me.ParentExtractViewModel = CType(CType(ParentExtractViewModel, Object), DiscountCodeViewModel)
+        Me.ParentExtractViewModel = CType(ParentExtractViewModel, DiscountCodeViewModel)
     End Sub
 
     ''' <summary>

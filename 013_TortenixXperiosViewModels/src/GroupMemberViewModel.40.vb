@@ -335,8 +335,8 @@ Partial Public Class GroupMemberViewModel
                 ' Only non-archived group ("G") rates are offered. A rate with charge basis "Y" is
                 ' kept only when the service type's invoice frequency is also "Y". With no service
                 ' type loaded, every "Y" rate is dropped. A Nothing list yields Nothing.
-                Return LKList?.Where(Function(x) x.Archive = False AndAlso DirectCast(CType(x, Object), ILKActivityRateViewModel).ActivityRateType = "G" AndAlso
-                    (DirectCast(CType(x, Object), ILKActivityRateViewModel).ActivityRateChargeBasis <> "Y" OrElse (LKServiceTypeViewModel IsNot Nothing AndAlso LKServiceTypeViewModel.InvoiceFrequency = "Y"))).ToList
+                Return LKList?.Where(Function(x) x.Archive = False AndAlso DirectCast(x, ILKActivityRateViewModel).ActivityRateType = "G" AndAlso
+                    (DirectCast(x, ILKActivityRateViewModel).ActivityRateChargeBasis <> "Y" OrElse (LKServiceTypeViewModel IsNot Nothing AndAlso LKServiceTypeViewModel.InvoiceFrequency = "Y"))).ToList
 
             Case NameOf(Remission)
                 ' Only non-archived remissions of the group type are offered.

@@ -335,15 +335,15 @@ Partial Public Class GroupViewModel
     Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
         Select Case LKName
             Case "ServiceType"
-                ' Archived entries are always dropped. Each entry is cast through Object to
+                ' Archived entries are always dropped. Each entry is cast to
                 ' the lookup's interface; an entry that does not implement it throws
                 ' InvalidCastException.
-                Return LKList.Where(Function(x) x.Archive = False AndAlso CType(CType(x, Object), ILKServiceTypeViewModel).ServiceTypeCategory = ServiceTypeCategoryEnum.Group).ToList
+                Return LKList.Where(Function(x) x.Archive = False AndAlso CType(x, ILKServiceTypeViewModel).ServiceTypeCategory = ServiceTypeCategoryEnum.Group).ToList
             Case "ActivityRate"
                 ' Only activity rates of type "G" are offered for a group.
-                Return LKList.Where(Function(x) x.Archive = False AndAlso CType(CType(x, Object), ILKActivityRateViewModel).ActivityRateType = "G").ToList
+                Return LKList.Where(Function(x) x.Archive = False AndAlso CType(x, ILKActivityRateViewModel).ActivityRateType = "G").ToList
             Case "TortenixForm"
-                Return LKList.Where(Function(x) x.Archive = False AndAlso CType(CType(x, Object), ILKTortenixFormViewModel).TortenixFormType = TortenixFormTypeEnum.GroupApplication).ToList
+                Return LKList.Where(Function(x) x.Archive = False AndAlso CType(x, ILKTortenixFormViewModel).TortenixFormType = TortenixFormTypeEnum.GroupApplication).ToList
             Case Else
                 Return MyBase.FilterLookup(LKName, LKList)
         End Select
