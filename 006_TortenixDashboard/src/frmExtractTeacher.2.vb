@@ -10,11 +10,11 @@ Imports Tortenix.CoreV4
 Imports Tortenix.DataObject
 Partial Public Class frmExtractTeacher
     Inherits frmBase
-    Implements IExtract 'VP-687
+    Implements IExtract
 
 
     Protected Overrides Sub SetFunctionKey()
-        m_FunctionKey = "ExtractTeacher" 'VP-605
+        m_FunctionKey = "ExtractTeacher"
     End Sub
 
 
@@ -42,7 +42,7 @@ Partial Public Class frmExtractTeacher
         ' The wizard opens on its first tab, so there is nothing to go back to yet.
         tbManager.Tools("Previous").SharedProps.Enabled = False
 
-        'VP-788 Control Field Visibility
+        'Control Field Visibility
 
         ComboLookup.LookupArea(cbxArea)
         ComboLookup.LookupDepartment(cbxDepartment)
@@ -91,7 +91,7 @@ Partial Public Class frmExtractTeacher
             item = Me.lvAvailableEvents.Items.Add(atn.ID.ToString, atn.EventTitle)
         Next
 
-        'VP-788 Adding Control Visibility
+        'Adding Control Visibility
         If ParameterEducation.tblParameterEducation(ConnectionKey).UseArea = False Then
             chkArea.Visible = False
         End If

@@ -37,7 +37,7 @@ Partial Public Class ActivityPlanYearViewModel
                 End If
             ' Unlike the rate, order and discount fields, these two show only for StandardRate
             ' and not for Residential.
-            Case "NoOfPupils", "SchoolYear" 'SC-3081
+            Case "NoOfPupils", "SchoolYear"
                 If Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.StandardRate Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Show
                 Else
@@ -47,16 +47,16 @@ Partial Public Class ActivityPlanYearViewModel
                 ' Sessions for terms 2 to 6 show only when the plan is linked to terms and
                 ' that academic year term exists. Term1Sessions has no case here and falls to
                 ' Notspecified.
-                Return If(Me.ActivityPlanViewModel.LinkedToTerms = True AndAlso Me.LKAcademicYearTerm2ViewModel IsNot Nothing, TortenixCoreEnums.CheckVisibilityEnum.Show, TortenixCoreEnums.CheckVisibilityEnum.Hide) 'SC-4041
+                Return If(Me.ActivityPlanViewModel.LinkedToTerms = True AndAlso Me.LKAcademicYearTerm2ViewModel IsNot Nothing, TortenixCoreEnums.CheckVisibilityEnum.Show, TortenixCoreEnums.CheckVisibilityEnum.Hide)
             Case "Term3Sessions"
-                Return If(Me.ActivityPlanViewModel.LinkedToTerms = True AndAlso Me.LKAcademicYearTerm3ViewModel IsNot Nothing, TortenixCoreEnums.CheckVisibilityEnum.Show, TortenixCoreEnums.CheckVisibilityEnum.Hide) 'SC-4041
+                Return If(Me.ActivityPlanViewModel.LinkedToTerms = True AndAlso Me.LKAcademicYearTerm3ViewModel IsNot Nothing, TortenixCoreEnums.CheckVisibilityEnum.Show, TortenixCoreEnums.CheckVisibilityEnum.Hide)
             Case "Term4Sessions"
-                Return If(Me.ActivityPlanViewModel.LinkedToTerms = True AndAlso Me.LKAcademicYearTerm4ViewModel IsNot Nothing, TortenixCoreEnums.CheckVisibilityEnum.Show, TortenixCoreEnums.CheckVisibilityEnum.Hide) 'SC-4041
+                Return If(Me.ActivityPlanViewModel.LinkedToTerms = True AndAlso Me.LKAcademicYearTerm4ViewModel IsNot Nothing, TortenixCoreEnums.CheckVisibilityEnum.Show, TortenixCoreEnums.CheckVisibilityEnum.Hide)
             Case "Term5Sessions"
-                Return If(Me.ActivityPlanViewModel.LinkedToTerms = True AndAlso Me.LKAcademicYearTerm5ViewModel IsNot Nothing, TortenixCoreEnums.CheckVisibilityEnum.Show, TortenixCoreEnums.CheckVisibilityEnum.Hide) 'SC-4041
+                Return If(Me.ActivityPlanViewModel.LinkedToTerms = True AndAlso Me.LKAcademicYearTerm5ViewModel IsNot Nothing, TortenixCoreEnums.CheckVisibilityEnum.Show, TortenixCoreEnums.CheckVisibilityEnum.Hide)
             Case "Term6Sessions"
-                Return If(Me.ActivityPlanViewModel.LinkedToTerms = True AndAlso Me.LKAcademicYearTerm6ViewModel IsNot Nothing, TortenixCoreEnums.CheckVisibilityEnum.Show, TortenixCoreEnums.CheckVisibilityEnum.Hide) 'SC-4041
-            Case "TeacherID" 'SC-3398
+                Return If(Me.ActivityPlanViewModel.LinkedToTerms = True AndAlso Me.LKAcademicYearTerm6ViewModel IsNot Nothing, TortenixCoreEnums.CheckVisibilityEnum.Show, TortenixCoreEnums.CheckVisibilityEnum.Hide)
+            Case "TeacherID"
                 ' Only Resource-owned schedules hide the teacher. Notspecified leaves the
                 ' decision to the default handling.
                 Select Case Me.ActivityPlanViewModel.ParentCollection.ScheduleOwnerType
@@ -117,11 +117,11 @@ Partial Public Class ActivityPlanYearViewModel
                 SetDiariseFromAcademicYearTerm()
             Case "Term1StartDate", "Term2StartDate", "Term3StartDate", "Term4StartDate", "Term5StartDate", "Term6StartDate"
                 SetDiariseFromAcademicYearTerm()
-            Case "Status" 'SC-5015
+            Case "Status"
                 ' The parent plan holds a copy of the current year's status, so every change
                 ' is pushed to it.
                 Me.ActivityPlanViewModel.CurrentActivityPlanYear_Status = Me.Status
-            Case "Term1Cost", "Term2Cost", "Term3Cost", "Term4Cost", "Term5Cost", "Term6Cost" 'SC-3912
+            Case "Term1Cost", "Term2Cost", "Term3Cost", "Term4Cost", "Term5Cost", "Term6Cost"
                 ' TotalCost is derived from the term costs, so any term cost change re-raises
                 ' it.
                 Me.RaisePropertyChanged("TotalCost")
@@ -145,7 +145,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public Overrides Function UserGetLabelDsc(PropertyName As String, ByRef FormattedValue As String) As Boolean
         Select Case PropertyName
             Case "Term1Sessions"
-                'SC-3255 property caption when Academic Year Term is defined Activity Plan Year TermSessions caption should not be shown
+                'property caption when Academic Year Term is defined Activity Plan Year TermSessions caption should not be shown
                 If Me.ActivityPlanViewModel.LinkedToTerms Then
                     Return False
                 Else
@@ -160,7 +160,6 @@ Partial Public Class ActivityPlanYearViewModel
     Public Overrides Function UserDefinedToolTip(PropertyName As String) As String
         Select Case PropertyName
             Case "Term1Sessions"
-                'SC-3255
                 If Me.ActivityPlanViewModel.LinkedToTerms Then
                     Return XperiosLanguage.GetLanguageString("Term1Sessions_ToolTip", "Enter Term 1 Sessions")
                 Else
@@ -236,7 +235,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public Sub CalculateStats()
         ' The scheduled count is the planned total from the term fields and does not depend on
         ' diary entries. For example, 10 + 12 + 8 and three zero terms give 30.
-        ScheduledSessionCount = Term1Sessions + Term2Sessions + Term3Sessions + Term4Sessions + Term5Sessions + Term6Sessions 'SC-1626.
+        ScheduledSessionCount = Term1Sessions + Term2Sessions + Term3Sessions + Term4Sessions + Term5Sessions + Term6Sessions
         ' The counters are reset first so that repeated calls do not add to earlier totals.
         RemainingSessionCount = 0
         DeliveredSessionCount = 0
@@ -248,7 +247,7 @@ Partial Public Class ActivityPlanYearViewModel
             ' counted. The If(..., False) turns a comparison that yields Nothing into False,
             ' so diaries with a null year or category are left out.
             Dim DiaryList = ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList.ToList.Where(Function(itm) If(itm.ActivityPlanYear = Me.ActivityPlanYear AndAlso (itm.ContactCategory = Models.XperiosEnums.ContactCategoryEnum.School OrElse itm.ContactCategory = Models.XperiosEnums.ContactCategoryEnum.Centre), False)).ToList
-            For Each itm In DiaryList 'SC-2051
+            For Each itm In DiaryList
                 'Tally Task Results
                 If itm.TaskResult Is Nothing Then
                     RemainingSessionCount += 1
@@ -263,7 +262,7 @@ Partial Public Class ActivityPlanYearViewModel
                         ' pupil adds one expected place, and only a set RegisterKey marked
                         ' present adds to actual. For example, two delivered sessions with 10
                         ' pupils each and 17 present give Expected 20 and Actual 17.
-                        If itm.TaskResult_MarkAsDelivered Then 'SC-2460
+                        If itm.TaskResult_MarkAsDelivered Then
                             ExpectedAttendance += 1
                             If jtm.RegisterKey IsNot Nothing AndAlso jtm.RegisterKey_Present Then Me.ActualAttendance += 1
                         End If
@@ -282,7 +281,6 @@ Partial Public Class ActivityPlanYearViewModel
             ' The collection is cleared so that a repeat call does not duplicate the slices.
             ' When nothing was expected, the chart gets a message instead of data.
             AttendanceChart.ChartCollection.Clear()
-            'SC-2089
             If ExpectedAttendance > 0 Then
                 AttendanceChart.ChartCollection.Add(New ChartStringValuePair With {.Label = $"Expected {ExpectedAttendance}", .Value = ExpectedAttendance})
                 AttendanceChart.ChartCollection.Add(New ChartStringValuePair With {.Label = $"Actual {ActualAttendance}", .Value = ActualAttendance})

@@ -63,7 +63,6 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return CDate("01-Jan-2000")
             Else
-                'HB-223
                 Dim lk As LKTuitionApplicantViewModel = TransferedFrom_TuitionApplicantLK
                 ' A booking with no source applicant yields Nothing for every TransferedFrom_
                 ' detail instead of throwing.
@@ -154,7 +153,6 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return "(LeaveRequestInfo Value)"
             Else
-                'HB-223
                 Dim lk As LKTuitionApplicantViewModel = TransferedFrom_TuitionApplicantLK
                 ' This returns Nothing, not "", when there is no source applicant. The visibility
                 ' check below treats both the same.
@@ -221,7 +219,6 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return "(LeaveReasonInfo Value)"
             Else
-                'HB-223
                 Dim lk As LKTuitionApplicantViewModel = TransferedFrom_TuitionApplicantLK
                 If lk Is Nothing Then
                     Return Nothing
@@ -283,7 +280,6 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                'HB-223
                 Dim lk As LKTuitionApplicantViewModel = TransferedFrom_TuitionApplicantLK
                 If lk Is Nothing Then
                     Return Nothing
@@ -344,7 +340,6 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return "(Tags Value)"
             Else
-                'HB-223
                 Dim lk As LKTuitionApplicantViewModel = TransferedFrom_TuitionApplicantLK
                 If lk Is Nothing Then
                     Return Nothing
@@ -404,7 +399,6 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return CDate("01-Jan-2000")
             Else
-                'HB-223
                 Dim lk As LKTuitionApplicantViewModel = TransferedFrom_TuitionApplicantLK
                 If lk Is Nothing Then
                     Return Nothing
@@ -478,7 +472,6 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return "C"
             Else
-                'HB-223
                 Dim lk As LKTuitionApplicantViewModel = TransferedFrom_TuitionApplicantLK
                 If lk Is Nothing Then
                     Return Nothing
@@ -660,7 +653,6 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return CDate("01-Jan-2000")
             Else
-                'HB-223
                 Dim lk As LKTuitionApplicantViewModel = TransferedFrom_TuitionApplicantLK
                 If lk Is Nothing Then
                     Return Nothing
@@ -732,7 +724,6 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return "(ChangeRequestInfo Value)"
             Else
-                'HB-223
                 Dim lk As LKTuitionApplicantViewModel = TransferedFrom_TuitionApplicantLK
                 If lk Is Nothing Then
                     Return Nothing
@@ -792,7 +783,6 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                'HB-223
                 Dim lk As LKTuitionApplicantViewModel = TransferedFrom_TuitionApplicantLK
                 If lk Is Nothing Then
                     Return Nothing
@@ -851,7 +841,6 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                'HB-223
                 Dim lk As LKTuitionApplicantViewModel = TransferedFrom_TuitionApplicantLK
                 If lk Is Nothing Then
                     Return Nothing
@@ -910,7 +899,6 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                'HB-223
                 Dim lk As LKTuitionApplicantViewModel = TransferedFrom_TuitionApplicantLK
                 If lk Is Nothing Then
                     Return Nothing
@@ -969,7 +957,6 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return CDate("01-Jan-2000")
             Else
-                'HB-223
                 Dim lk As LKTuitionApplicantViewModel = TransferedFrom_TuitionApplicantLK
                 If lk Is Nothing Then
                     Return Nothing
@@ -1040,7 +1027,6 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                'HB-223
                 Dim lk As LKTuitionApplicantViewModel = TransferedFrom_TuitionApplicantLK
                 If lk Is Nothing Then
                     Return Nothing
@@ -1099,7 +1085,6 @@ Partial Public Class BookingLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                'HB-223
                 Dim lk As LKTuitionApplicantViewModel = TransferedFrom_TuitionApplicantLK
                 If lk Is Nothing Then
                     Return Nothing

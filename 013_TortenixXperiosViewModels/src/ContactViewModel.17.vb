@@ -24,7 +24,7 @@ Partial Public Class ContactViewModel
             Return srm
         End If
 
-        'RFC28409 Allow archived users to have contact without email.
+        'Allow archived users to have contact without email.
         If IsUser = True AndAlso WorkEmail = "" AndAlso Not UserViewModel.Archive Then
             srm.SetError("Validate Contact", "A User must have a Work Email (This can be the same as the private email)", "")
             Return srm
@@ -88,7 +88,6 @@ Partial Public Class ContactViewModel
         If CentreViewModel IsNot Nothing AndAlso CentreViewModel.ProspectusItemViewModelCollection IsNot Nothing Then
             ' Centre items are checked only when added or modified.
             For Each PIVM In CentreViewModel.ProspectusItemViewModelCollection.VmList.Where(Function(x) x.ItemModel IsNot Nothing AndAlso x.ItemModel.IsAddedOrModified)
-                'RFC25550.
                 If PIVM.Activity_RequiresSubjects AndAlso PIVM.ProspectusItemSubjectViewModelCollection.VmFilteredList.Count = 0 Then
                     srm.SetError(XperiosLanguage.GetLanguageString("Error", "Error"), XperiosLanguage.GetLanguageString("ProspectusSubjectError", "Must have at least one subject selected if you have selected 'Requires Subjects"), "")
                     Return srm
@@ -100,7 +99,6 @@ Partial Public Class ContactViewModel
             ' School items are checked whether or not they changed, and each item's own
             ' OKToSaveAsync must also pass.
             For Each PIVM In SchoolViewModel.ProspectusItemViewModelCollection.VmList.Where(Function(x) x.ItemModel IsNot Nothing)
-                'RFC25550.
                 If PIVM.Activity_RequiresSubjects AndAlso PIVM.ProspectusItemSubjectViewModelCollection.VmFilteredList.Count = 0 Then
                     srm.SetError(XperiosLanguage.GetLanguageString("Error", "Error"), XperiosLanguage.GetLanguageString("ProspectusSubjectError", "Must have at least one subject selected if you have selected 'Requires Subjects"), "")
                     Return srm
@@ -147,7 +145,7 @@ Partial Public Class ContactViewModel
             End If
         End If
 
-        'RFC25876 Zendevio integration
+        'Zendevio integration
         Dim smrZendevio = Await Me.ValidateZendevioIntegrationAsync
         ' Earlier successful replies, such as the contract result, are discarded. The caller gets
         ' only the integration check's reply.

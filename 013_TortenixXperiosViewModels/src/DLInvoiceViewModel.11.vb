@@ -41,7 +41,7 @@ Partial Public Class DLInvoiceViewModel
         If preCheck((InvoicePaymentStatus = PaymentStatusEnum.Reversed), $"This transaction has already been reversed and can not be free text changed.", True) Then Return 0
         myValue = ItemModel.GrandTotal
         If DebtorType.DebtorTypeEnum = DebtorTypeEnum.Debtor Then
-            'DA-647 - show warnings for De-registrations that have have no credit line as of 9/4/2025 - NOTE - this is just icing on the cake, DA-647 didn't specifically ask for this
+            'show warnings for De-registrations that have have no credit line as of 9/4/2025
             myService = LKServiceTypeViewModelCollection.ItemModelBase.FirstOrDefault(Function(x) x.ServiceTypeCategory = LKServiceTypeModel.LKServiceTypeModelServiceCategoryEnum.EventCategory)
             ' Debtor rule: the invoice has exactly one line, and that line's service is the
             ' first event-category service in the lookup.

@@ -23,7 +23,7 @@ Public Partial Class DLInvoiceViewModel
 #Region "Debtor_OutstandingBalance (Origin)"
 
     ' * Property overriding Suppressed *
-    ' RWMB-3869 property is now in ContactLedgerViewModel - Debtor_OutstandingBalance Property
+    'property is now in ContactLedgerViewModel - Debtor_OutstandingBalance Property
 
     ' * Visibility override *
     Public ReadOnly Property Debtor_OutstandingBalance_Visible As Boolean

@@ -400,7 +400,7 @@ Public Class DisabilityViewModel
 						'Update succeeded, we can now commit our changes (if successful):
 						Me.Modified = False
 
-						'GS-1049 : Update lk, if is has chnages.
+						'Update lk, if is has chnages.
 						Dim LKVMC As LKDisabilityViewModelCollection = Nothing
 						If TypeOf XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection Is LKDisabilityViewModelCollection Then
 							LKVMC = XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection
@@ -489,7 +489,7 @@ Public Class DisabilityViewModel
 						End If
 					Else
 
-						'GS-876  Update record in Disability in lk collection while Updating with DB changes, this is coming from server as its designed in this way to update lk, hence just replacing record
+						'Update record in Disability in lk collection while Updating with DB changes, this is coming from server as its designed in this way to update lk, hence just replacing record
 						If LKDisabilityViewModelCollection IsNot Nothing AndAlso LKDisabilityViewModelCollection.VMLK IsNot Nothing Then
 							'I have applied this Updated logic, as currently this is only for simple bullet rows, not row
 							Dim CurLKDisabilityViewModel = LKDisabilityViewModelCollection.VMLK.Where(Function(m) m.ID = Me.Disability).FirstOrDefault
@@ -507,7 +507,7 @@ Public Class DisabilityViewModel
 
 			Dim LKDisabilityViewModel As LKDisabilityViewModel = Nothing
 
-			'GS-916 Update Data With Dependents, The lookup record will already have been removed while warn user to close record (if is is open)
+			'Update Data With Dependents, The lookup record will already have been removed while warn user to close record (if is is open)
 			If LKDisabilityViewModelCollection IsNot Nothing AndAlso LKDisabilityViewModelCollection.VMLK IsNot Nothing Then
 				LKDisabilityViewModel = LKDisabilityViewModelCollection.VMLK.Where(Function(m) m.ID = Me.Disability).FirstOrDefault
 

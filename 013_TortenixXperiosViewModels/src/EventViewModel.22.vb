@@ -32,7 +32,6 @@ Partial Public Class EventViewModel
                     If Return_sReply.Success Then
                         Modified = False
 
-                        'MVM-314
                         Dim LKEventViewModelCollection As LKEventViewModelCollection = Nothing
                         ' The lookup list is touched only when the display container holds an
                         ' event lookup collection; otherwise this stays Nothing and only the sync
@@ -151,7 +150,6 @@ Partial Public Class EventViewModel
                     If sReply.Model IsNot Nothing Then
                         Dim LKEventModel As LKEventModel = sReply.Model
 
-                        'MVM-1135
                         If ItemModel.WasAdded Then
 
                             ' A new event is appended to the list and made the current lookup

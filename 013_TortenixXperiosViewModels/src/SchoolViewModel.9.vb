@@ -6,7 +6,7 @@ Partial Public Class SchoolViewModel
     Implements IContactTypeViewModel
     Implements IActivityClientViewModel
 
-    Public Async Function UpdateLKDataAsync(SchoolProxy As SchoolProxy) As Task  ' DSR-18925 additional parameter with SchoolCategory,Prospectus, FinancialCode  
+    Public Async Function UpdateLKDataAsync(SchoolProxy As SchoolProxy) As Task  ' additional parameter with SchoolCategory,Prospectus, FinancialCode  
         ' Added or edited records are checked before deletion, so only one request is sent per
         ' call; an unchanged record sends nothing.
         If Me.ItemModel.WasAddedOrModified Then
@@ -22,13 +22,13 @@ Partial Public Class SchoolViewModel
                 .SchoolCategory = Me.SchoolCategory,
                 .Prospectus = Me.Prospectus,
                 .FinancialCode = Me.FinancialCode,
-.LastSLANotification = Me.LastSLANotification, ' DSR-30274
+.LastSLANotification = Me.LastSLANotification,
 .LastConfirmDiaryNotification = Me.LastConfirmDiaryNotification,
 .Manager = Me.Manager
                    }
             s.Archive = Archive
             ' CByte throws an OverflowException if the numeric value is outside 0 to 255.
-            s.AlternativeTermBreak = CByte(AlternativeTermBreak) 'DSR-29495
+            s.AlternativeTermBreak = CByte(AlternativeTermBreak)
             Await SchoolProxy.UpdateSchoolToSyncAsync(True, s)
         ElseIf Me.ItemModel.WasDeleted Then
             ' A deletion sends only the school ID, not the record's details.

@@ -75,7 +75,7 @@ Partial Public Class TeacherViewModel
             Case 6
                 NonWorkingTimeViewModelCollection.AcademicYearNo = CurrentAcademicYearNo
             Case 7
-                'VTS-1905 instantiating Teacher pay claim viewmodel on Allowance tab.
+                'instantiating Teacher pay claim viewmodel on Allowance tab.
                 If TeacherPayClaimViewModelCollection Is Nothing Then
                     ' The pay claim collection is built only on the first visit to this tab. Later
                     ' visits reuse it without reloading dates or lookups.

@@ -73,7 +73,6 @@ Public Class LKCardScheduleViewModelCollection
             Return m_vmLK
         End Get
         Set(ByVal value As ObservableCollection(Of LKCardScheduleViewModel))
-            ' SV-1182
             If m_vmLK IsNot Nothing Then RemoveHandler m_vmLK.CollectionChanged, AddressOf ListChanged
             m_vmLK = value
             If m_vmLK IsNot Nothing Then AddHandler m_vmLK.CollectionChanged, AddressOf ListChanged
