@@ -272,7 +272,7 @@ Public Class CardScheduleProxy
                             cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
                         Else
                             cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
-                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", CType(syncCardScheduleModel, BaseModel).LastSyncDateTime))
+                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncCardScheduleModel.LastSyncDateTime))
                         End If
                         Dim rc = Await cmdUpdate.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -301,7 +301,7 @@ Public Class CardScheduleProxy
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
                         Else
                             cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
-                            cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", CType(syncCardScheduleModel, BaseModel).LastSyncDateTime))
+                            cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncCardScheduleModel.LastSyncDateTime))
                         End If
                         Dim rc = Await cmdInsert.ExecuteNonQueryAsync()
                     Catch ex As Exception

@@ -49,7 +49,7 @@ Public Class QnADocumentQuestionProxy
         replyContext = Await MyBase.UpdateAsync(Of QnADocumentQuestionModel)("QnADocumentQuestion", QnADocumentQuestionModel, UseMaster).ConfigureAwait(False)
         ' A failed save leaves the model marked as changed.
         If replyContext.Success Then
-            CType(QnADocumentQuestionModel, BaseModel).AcceptAllChanges()
+            QnADocumentQuestionModel.AcceptAllChanges()
         End If
         Return replyContext
     End Function
@@ -59,13 +59,13 @@ Public Class QnADocumentQuestionProxy
         If QnADocumentQuestionModels.Count > 0 Then
             ' Only added, modified or deleted items go to the server, so unchanged ones add no
             ' load. If none qualify, the empty list is still sent.
-            Dim UpdateList As List(Of QnADocumentQuestionModel) = (From m In QnADocumentQuestionModels Where (CType(m, BaseModel).IsAddedOrModified()) Or CType(m, BaseModel).IsDeleted()).ToList
+            Dim UpdateList As List(Of QnADocumentQuestionModel) = (From m In QnADocumentQuestionModels Where (m.IsAddedOrModified()) Or m.IsDeleted()).ToList
             replyContext = Await MyBase.UpdateListAsync(Of QnADocumentQuestionModel)("QnADocumentQuestion", UpdateList, UseMaster).ConfigureAwait(False)
             ' Changes are accepted only after a successful save, so after a failure every item
             ' keeps its pending state and can be sent again.
             If replyContext.Success Then
                 For Each m As QnADocumentQuestionModel In UpdateList
-                    CType(m, BaseModel).AcceptAllChanges()
+                    m.AcceptAllChanges()
                 Next
             End If
         Else

@@ -121,7 +121,7 @@ Public Class VisionPeriodProxy
     Public Async Function UpdateVisionPeriodAsync(VisionPeriodModel As VisionPeriodModel, Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim result = Await Me.UpdateAsync(Of VisionPeriodModel)("VisionPeriod", VisionPeriodModel, UseMaster).ConfigureAwait(False)
         If result.Success Then
-            CType(VisionPeriodModel, Tortenix.Xperios.Core.BaseModel).AcceptAllChanges()
+            VisionPeriodModel.AcceptAllChanges()
         End If
         Return result
     End Function

@@ -78,7 +78,7 @@ Partial Public Class ActivityPlanViewModel : Inherits ListModifyItemBaseViewMode
 			' These steps run even when ChangePropertyValue reports no change. Assigning the same
 			' value still marks the model, the item and, when attached, the collection as
 			' modified, and still reaches PropertyModified.
-			CType(ItemModel, BaseModel).MarkAsModified()
+			ItemModel.MarkAsModified()
 			If Attached Then ParentCollection.Modified = True
 			Modified = True
 			PropertyModified("ActivityPlan", oldVal, True)
@@ -143,7 +143,7 @@ Partial Public Class ActivityPlanViewModel : Inherits ListModifyItemBaseViewMode
 			If value IsNot Nothing Then
 				Dim oldVal As String = ItemModel.ActivityPlanDsc
 				If ChangePropertyValue(ItemModel.ActivityPlanDsc, value, "ActivityPlanDsc") Then RaisePropertyChanged("ActivityPlanDsc")
-				CType(ItemModel, BaseModel).MarkAsModified()
+				ItemModel.MarkAsModified()
 				If Attached Then ParentCollection.Modified = True
 				Modified = True
 				PropertyModified("ActivityPlanDsc", oldVal, True)
@@ -239,7 +239,7 @@ Partial Public Class ActivityPlanViewModel : Inherits ListModifyItemBaseViewMode
 					RaisePropertyChanged("ActivityPlanType")
 					RaisePropertyChanged("ActivityPlanType_Formatted")
 				End If
-				CType(ItemModel, BaseModel).MarkAsModified()
+				ItemModel.MarkAsModified()
 				If Attached Then ParentCollection.Modified = True
 				Modified = True
 				PropertyModified("ActivityPlanType", oldVal, True)
@@ -304,7 +304,7 @@ Partial Public Class ActivityPlanViewModel : Inherits ListModifyItemBaseViewMode
 		Set(value As System.Nullable(Of Guid))
 			Dim oldVal As System.Nullable(Of Guid) = ItemModel.ServiceType
 			If ChangePropertyValue(ItemModel.ServiceType, value, "ServiceType") Then RaisePropertyChanged("ServiceType")
-			CType(ItemModel, BaseModel).MarkAsModified()
+			ItemModel.MarkAsModified()
 			If Attached Then ParentCollection.Modified = True
 			Modified = True
 			PropertyModified("ServiceType", oldVal, True)
@@ -397,7 +397,7 @@ Partial Public Class ActivityPlanViewModel : Inherits ListModifyItemBaseViewMode
 		Set(value As System.Nullable(Of Guid))
 			Dim oldVal As System.Nullable(Of Guid) = ItemModel.Debtor
 			If ChangePropertyValue(ItemModel.Debtor, value, "Debtor") Then RaisePropertyChanged("Debtor")
-			CType(ItemModel, BaseModel).MarkAsModified()
+			ItemModel.MarkAsModified()
 			If Attached Then ParentCollection.Modified = True
 			Modified = True
 			PropertyModified("Debtor", oldVal, True)
@@ -480,7 +480,7 @@ Partial Public Class ActivityPlanViewModel : Inherits ListModifyItemBaseViewMode
 		Set(value As System.Nullable(Of Guid))
 			Dim oldVal As System.Nullable(Of Guid) = ItemModel.VenueID
 			If ChangePropertyValue(ItemModel.VenueID, value, "VenueID") Then RaisePropertyChanged("VenueID")
-			CType(ItemModel, BaseModel).MarkAsModified()
+			ItemModel.MarkAsModified()
 			If Attached Then ParentCollection.Modified = True
 			Modified = True
 			PropertyModified("VenueID", oldVal, True)
@@ -580,7 +580,7 @@ Partial Public Class ActivityPlanViewModel : Inherits ListModifyItemBaseViewMode
 				RaisePropertyChanged("StartDate")
 				RaisePropertyChanged("StartDate_Formatted")
 			End If
-			CType(ItemModel, BaseModel).MarkAsModified()
+			ItemModel.MarkAsModified()
 			If Attached Then ParentCollection.Modified = True
 			Modified = True
 			PropertyModified("StartDate", oldVal, True)
@@ -667,7 +667,7 @@ Partial Public Class ActivityPlanViewModel : Inherits ListModifyItemBaseViewMode
 				RaisePropertyChanged("EndDate")
 				RaisePropertyChanged("EndDate_Formatted")
 			End If
-			CType(ItemModel, BaseModel).MarkAsModified()
+			ItemModel.MarkAsModified()
 			If Attached Then ParentCollection.Modified = True
 			Modified = True
 			PropertyModified("EndDate", oldVal, True)

@@ -62,7 +62,7 @@ Partial Public Class AuditionApplicantViewModel
                 ' field, because PropertyModified needs it. Writing requires ItemModel to be set.
                 Dim LeaveRequestInfoOld As String = ItemModel.LeaveRequestInfo
                 If ChangePropertyValue(ItemModel.LeaveRequestInfo, value, "LeaveRequestInfo") Then RaisePropertyChanged("LeaveRequestInfo")
-                CType(ItemModel, Tortenix.Xperios.Core.BaseModel).MarkAsModified()
+                ItemModel.MarkAsModified()
                 ' Edits flag the parent collection only when this view model was attached to it in
                 ' the constructor.
                 If Attached Then ParentCollection.Modified = True
@@ -132,7 +132,7 @@ Partial Public Class AuditionApplicantViewModel
             ' the text setters, Nothing is accepted here and clears the reason.
             Dim LeaveReasonOld As Guid? = ItemModel.LeaveReason
             If ChangePropertyValue(ItemModel.LeaveReason, value, "LeaveReason") Then RaisePropertyChanged("LeaveReason")
-            CType(ItemModel, Tortenix.Xperios.Core.BaseModel).MarkAsModified()
+            ItemModel.MarkAsModified()
             If Attached Then ParentCollection.Modified = True
             Modified = True
             PropertyModified("LeaveReason", LeaveReasonOld, True)
@@ -226,7 +226,7 @@ Partial Public Class AuditionApplicantViewModel
             If value IsNot Nothing Then
                 Dim LeaveReasonInfoOld As String = ItemModel.LeaveReasonInfo
                 If ChangePropertyValue(ItemModel.LeaveReasonInfo, value, "LeaveReasonInfo") Then RaisePropertyChanged("LeaveReasonInfo")
-                CType(ItemModel, Tortenix.Xperios.Core.BaseModel).MarkAsModified()
+                ItemModel.MarkAsModified()
                 If Attached Then ParentCollection.Modified = True
                 Modified = True
                 PropertyModified("LeaveReasonInfo", LeaveReasonInfoOld, True)
@@ -306,7 +306,7 @@ Partial Public Class AuditionApplicantViewModel
             ' Both the date and its formatted text are refreshed only when the value actually
             ' changed.
             If ChangePropertyValue(ItemModel.FinishDate, value, "FinishDate") Then RaisePropertyChanged("FinishDate"):  RaisePropertyChanged("FinishDate_Formatted")
-            CType(ItemModel, Tortenix.Xperios.Core.BaseModel).MarkAsModified()
+            ItemModel.MarkAsModified()
             If Attached Then ParentCollection.Modified = True
             Modified = True
             PropertyModified("FinishDate", FinishDateOld, True)
@@ -400,7 +400,7 @@ Partial Public Class AuditionApplicantViewModel
         Set(value As Date?)
             Dim ChangeRequestDateOld As Date? = ItemModel.ChangeRequestDate 
             If ChangePropertyValue(ItemModel.ChangeRequestDate, value, "ChangeRequestDate") Then RaisePropertyChanged("ChangeRequestDate"):  RaisePropertyChanged("ChangeRequestDate_Formatted")
-            CType(ItemModel, Tortenix.Xperios.Core.BaseModel).MarkAsModified()
+            ItemModel.MarkAsModified()
             If Attached Then ParentCollection.Modified = True
             Modified = True
             PropertyModified("ChangeRequestDate", ChangeRequestDateOld, True)
@@ -479,7 +479,7 @@ Partial Public Class AuditionApplicantViewModel
 			If value IsNot Nothing Then
                 Dim ChangeRequestInfoOld As String = ItemModel.ChangeRequestInfo 
                 If ChangePropertyValue(ItemModel.ChangeRequestInfo, value, "ChangeRequestInfo") Then RaisePropertyChanged("ChangeRequestInfo")
-                CType(ItemModel, Tortenix.Xperios.Core.BaseModel).MarkAsModified()
+                ItemModel.MarkAsModified()
                 If Attached Then ParentCollection.Modified = True
                 Modified = True
                 PropertyModified("ChangeRequestInfo", ChangeRequestInfoOld, True)
@@ -541,7 +541,7 @@ Partial Public Class AuditionApplicantViewModel
 			If value IsNot Nothing Then
                 Dim TagsOld As String = ItemModel.Tags 
                 If ChangePropertyValue(ItemModel.Tags, value, "Tags") Then RaisePropertyChanged("Tags")
-                CType(ItemModel, Tortenix.Xperios.Core.BaseModel).MarkAsModified()
+                ItemModel.MarkAsModified()
                 If Attached Then ParentCollection.Modified = True
                 Modified = True
                 PropertyModified("Tags", TagsOld, True)

@@ -40,7 +40,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             ' the reply unchanged.
             If Me.CurrentListViewModel.DLInvoiceViewModelCollection IsNot Nothing AndAlso Me.CurrentListViewModel.DLInvoiceViewModelCollection.CurrentListViewModel IsNot Nothing AndAlso Me.CurrentListViewModel.DLInvoiceViewModelCollection.CurrentListViewModel.ItemModel IsNot Nothing Then
 
-                If CType(Me.CurrentListViewModel.DLInvoiceViewModelCollection.CurrentListViewModel.ItemModel, Tortenix.Xperios.Core.BaseModel).IsModified Then
+                If Me.CurrentListViewModel.DLInvoiceViewModelCollection.CurrentListViewModel.ItemModel.IsModified Then
 
                     _ServerReplyContext = Await Me.CurrentListViewModel.DLInvoiceViewModelCollection.UpdateListAsync
 

@@ -624,7 +624,7 @@ Partial Public Class EventViewModel
             ' Loads the long text on first read only. A newly Added record has nothing stored to
             ' fetch. FullDsc_Read stops a second load, and FullDsc_Reading stops a nested load
             ' while one is already under way.
-            If CType(ItemModel, BaseModel).ObjectState <> ObjectStateEnum.Added AndAlso Not ItemModel.FullDsc_Read AndAlso Not ItemModel.FullDsc_Reading Then ReadFullDsc()
+            If ItemModel.ObjectState <> ObjectStateEnum.Added AndAlso Not ItemModel.FullDsc_Read AndAlso Not ItemModel.FullDsc_Reading Then ReadFullDsc()
             Return ItemModel.FullDsc
          ElseIf LKEventViewModel IsNot Nothing Then
             Return LKEventViewModel.GetValue(Of String)("FullDsc")
@@ -691,7 +691,7 @@ Partial Public Class EventViewModel
          ElseIf ItemModel IsNot Nothing Then
             ' Same lazy-load rule as FullDsc: no read for an Added record, and none while a read
             ' is done or already in progress.
-            If CType(ItemModel, BaseModel).ObjectState <> ObjectStateEnum.Added AndAlso Not ItemModel.Audience_Read AndAlso Not ItemModel.Audience_Reading Then ReadAudience()
+            If ItemModel.ObjectState <> ObjectStateEnum.Added AndAlso Not ItemModel.Audience_Read AndAlso Not ItemModel.Audience_Reading Then ReadAudience()
             Return ItemModel.Audience
          ElseIf LKEventViewModel IsNot Nothing Then
             Return LKEventViewModel.GetValue(Of String)("Audience")

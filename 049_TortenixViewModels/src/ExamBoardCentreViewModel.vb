@@ -90,7 +90,7 @@ Public Class ExamBoardCentreViewModel
       End If
       ' The record is marked modified even when the new value equals the old one, so assigning
       ' the same value still counts as an edit.
-      CType(ItemModel, BaseModel).MarkAsModified()
+      ItemModel.MarkAsModified()
 
       If Me.Attached Then
         Me.ParentCollection.Modified = True
@@ -160,7 +160,7 @@ Public Class ExamBoardCentreViewModel
         If Me.ChangePropertyValue(Of String)(ItemModel.ExamBoardCentreDsc, value, "ExamBoardCentreDsc") Then
           Me.RaisePropertyChanged("ExamBoardCentreDsc")
         End If
-        CType(ItemModel, BaseModel).MarkAsModified()
+        ItemModel.MarkAsModified()
 
         If Me.Attached Then
           Me.ParentCollection.Modified = True
@@ -231,7 +231,7 @@ Public Class ExamBoardCentreViewModel
       If Me.ChangePropertyValue(Of Guid)(ItemModel.ExamBoard, value, "ExamBoard") Then
         Me.RaisePropertyChanged("ExamBoard")
       End If
-      CType(ItemModel, BaseModel).MarkAsModified()
+      ItemModel.MarkAsModified()
 
       If Me.Attached Then
         Me.ParentCollection.Modified = True
@@ -297,7 +297,7 @@ Public Class ExamBoardCentreViewModel
       If Me.ChangePropertyValue(Of Boolean)(ItemModel.Archive, value, "Archive") Then
         Me.RaisePropertyChanged("Archive")
       End If
-      CType(ItemModel, BaseModel).MarkAsModified()
+      ItemModel.MarkAsModified()
 
       If Me.Attached Then
         Me.ParentCollection.Modified = True

@@ -93,7 +93,7 @@ Partial Public Class TuitionBillingViewModel
       End If
 
       'Mark as Modified
-      CType(ItemModel, BaseModel).MarkAsModified()
+      ItemModel.MarkAsModified()
 
       If Me.Attached Then Me.ParentCollection.Modified = True
       Me.Modified = True
@@ -213,7 +213,7 @@ Partial Public Class TuitionBillingViewModel
       End If
 
       'Mark as Modified
-      CType(ItemModel, BaseModel).MarkAsModified()
+      ItemModel.MarkAsModified()
 
       If Me.Attached Then Me.ParentCollection.Modified = True
       Me.Modified = True
