@@ -451,15 +451,15 @@ Public Class ProspectusItemLanguageProxy
                     End Using
                     Return RetVal
                 Catch ex As Exception
-                    CType(RetVal, Xperios.Core.ServerReplyContext).Success = False
-                    CType(RetVal, Xperios.Core.ServerReplyContext).ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
-                    CType(RetVal, Xperios.Core.ServerReplyContext).ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(getSQL)
+                    RetVal.Success = False
+                    RetVal.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
+                    RetVal.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(getSQL)
                     Return RetVal
                 End Try
             End Using
         Else
-            CType(RetVal, Xperios.Core.ServerReplyContext).Success = False
-            CType(RetVal, Xperios.Core.ServerReplyContext).ErrorContext = validateContext.ErrorContext
+            RetVal.Success = False
+            RetVal.ErrorContext = validateContext.ErrorContext
             Return RetVal
         End If
 

@@ -359,7 +359,7 @@ Public Class DisabilityViewModel
                 Me.LKViewModel = New LKDisabilityViewModel With {.LKDisabilityModel = GetResultList.Model}
                 Await Me.LoadLookups()
             End If
-            Return CType(GetResultList, ServerReplyContext)
+            Return GetResultList
         End Using
     End Function
 

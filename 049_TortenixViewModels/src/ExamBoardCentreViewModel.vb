@@ -422,14 +422,14 @@ CollectionAttached:
 
     Dim ExamBoardCentreReply As ServerModelReplyContext(Of ExamBoardCentreModel) = Await ExamBoardCentreProxy.GetExamBoardCentreAsync(Me.ID, False)
 
-    If CType(ExamBoardCentreReply, ServerReplyContext).Success Then
+    If ExamBoardCentreReply.Success Then
       ' A successful reply with no model is turned into a failure with a not-found message, so
       ' callers only have to check Success.
       If ExamBoardCentreReply.Model Is Nothing Then
-        CType(ExamBoardCentreReply, ServerReplyContext).ResultInformation = ""
-        CType(ExamBoardCentreReply, ServerReplyContext).Success = False
-        CType(ExamBoardCentreReply, ServerReplyContext).ErrorContext = New ErrorContext(String.Format("ExamBoardCentre with ID {0} not found", Me.ID), "", "")
-        Return CType(ExamBoardCentreReply, ServerReplyContext).ToServerReplyContext
+        ExamBoardCentreReply.ResultInformation = ""
+        ExamBoardCentreReply.Success = False
+        ExamBoardCentreReply.ErrorContext = New ErrorContext(String.Format("ExamBoardCentre with ID {0} not found", Me.ID), "", "")
+        Return ExamBoardCentreReply.ToServerReplyContext
 
       End If
       ' The model is assigned straight to the backing property, so the per-field setters and
@@ -446,7 +446,7 @@ CollectionAttached:
       ' anything was assigned during the load hooks.
       Modified = False
     End If
-    Return CType(ExamBoardCentreReply, ServerReplyContext).ToServerReplyContext
+    Return ExamBoardCentreReply.ToServerReplyContext
   End Function
   ''' <summary>
   ''' The steps run in order and the chain stops at the first failed reply. Modified is cleared

@@ -165,8 +165,8 @@ Public Class LKAuditionGenreViewModel
         Dim replyServerLKItem As ServerLKModelReplyContext(Of LKAuditionGenreModel) = Await AuditionGenreProxy.AuditionGenreLookupItemAsync(ID, False)
 
         ' On failure the server's reply is passed back and the current model is kept.
-        If Not CType(replyServerLKItem, ServerReplyContext).Success Then
-            Return CType(replyServerLKItem, ServerReplyContext).ToServerReplyContext
+        If Not replyServerLKItem.Success Then
+            Return replyServerLKItem.ToServerReplyContext
         End If
 
         Dim item As LKAuditionGenreModel = replyServerLKItem.Model

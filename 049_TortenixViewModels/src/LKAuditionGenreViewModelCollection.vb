@@ -126,7 +126,7 @@ Public Class LKAuditionGenreViewModelCollection
         Dim replyServerLKList As ServerLKModelListReplyContext(Of LKAuditionGenreModel) = Await Proxy.AuditionGenreLookupAsync(Predicate, UseMaster)
         ' A failed reply still sets an empty, non-null list, so reads of vmFilteredLK do not start
         ' another load.
-        If Not CType(replyServerLKList, ServerReplyContext).Success Then
+        If Not replyServerLKList.Success Then
             vmLK = New ObservableCollection(Of LKAuditionGenreViewModel)()
         Else
             vmLK = New ObservableCollection(Of LKAuditionGenreViewModel)()
