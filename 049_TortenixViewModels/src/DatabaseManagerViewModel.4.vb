@@ -96,8 +96,7 @@ Partial Public Class DatabaseManagerViewModel
         MenuManager.UserIsAnAdministrator = False
 
         Using up As New UserProxy
-          ' DirectCast throws if the contact collection is not this list type.
-          Dim userReply = Await up.GetUserByZendevioContactIDAsync(DirectCast(EnsembleViewModel.ZendevioContactViewModelCollection, ListBaseViewModelCollection(Of ZendevioContactViewModel)).CurrentListViewModel.ZendevioID, 1, False)
+          Dim userReply = Await up.GetUserByZendevioContactIDAsync(EnsembleViewModel.ZendevioContactViewModelCollection.CurrentListViewModel.ZendevioID, 1, False)
           If Not userReply.Success Then
             Return userReply.ToServerReplyContext
           End If

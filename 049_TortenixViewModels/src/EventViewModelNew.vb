@@ -91,7 +91,7 @@ Partial Public Class EventViewModel
         ' The base call fills ToolBarItems and its return value is unused. The append order sets
         ' the order of the tools: base tools, then delegate tools, then finance tools.
         MyBase.DefineMenuToolBar()
-        Dim oDelegateItems As List(Of ToolBarItem) = DirectCast(EventDelegateViewModelCollection, PupilActivityViewModelCollection).DefineMenuToolBar()
+        Dim oDelegateItems As List(Of ToolBarItem) = EventDelegateViewModelCollection.DefineMenuToolBar()
         ToolBarItems.Append(oDelegateItems)
         ' ShowToolBarTool is passed as the callback, so the visibility of the finance tools is
         ' still decided by this class.
@@ -137,7 +137,7 @@ Partial Public Class EventViewModel
             End If
             If Not bShow.HasValue Then
                 If SelectedTabIndex = 1 Then
-                    bShow = DirectCast(EventDelegateViewModelCollection, PupilActivityViewModelCollection).ShowToolBarTool(ToolBarItemKey)
+                    bShow = EventDelegateViewModelCollection.ShowToolBarTool(ToolBarItemKey)
                     If Not bShow.HasValue Then
                         ' Finance tools need a current delegate with an invoice or a deposit
                         ' invoice, and the inner list on its tab 1. Any other case hides them
