@@ -54,7 +54,7 @@ Partial Public Class PupilProxy
                     If Reader IsNot Nothing Then
                         ' The reader is disposed even when a row fails to read, before the Using
                         ' block disposes the command.
-                        CType(Reader, IDisposable).Dispose()
+                        Reader.Dispose()
                     End If
                 End Try
 
@@ -108,7 +108,7 @@ Partial Public Class PupilProxy
                     End While
                 Finally
                     If Reader IsNot Nothing Then
-                        CType(Reader, IDisposable).Dispose()
+                        Reader.Dispose()
                     End If
                 End Try
 
@@ -160,7 +160,7 @@ Partial Public Class PupilProxy
                     End While
                 Finally
                     If Reader IsNot Nothing Then
-                        CType(Reader, IDisposable).Dispose()
+                        Reader.Dispose()
                     End If
                 End Try
 
@@ -218,7 +218,7 @@ Partial Public Class PupilProxy
                     End While
                 Finally
                     If Reader IsNot Nothing Then
-                        CType(Reader, IDisposable).Dispose()
+                        Reader.Dispose()
                     End If
                 End Try
 

@@ -535,7 +535,7 @@ Public Class ResourceGroupProxy
                         End While
                     Finally
                         'Always close the reader
-                        If rdr IsNot Nothing Then CType(rdr, IDisposable).Dispose()
+                        If rdr IsNot Nothing Then rdr.Dispose()
                     End Try
 
                     Return scReturn
@@ -583,7 +583,7 @@ Public Class ResourceGroupProxy
                     End While
                 Finally
                     'Always close the reader
-                    If Not rdr Is Nothing Then CType(rdr, IDisposable).Dispose()
+                    If Not rdr Is Nothing Then rdr.Dispose()
                 End Try
             Catch ex As Exception
                 scReturn.Success = False
@@ -636,7 +636,7 @@ Public Class ResourceGroupProxy
                     End While
                 Finally
                     'Always close the reader
-                    If Not rdr Is Nothing Then CType(rdr, IDisposable).Dispose()
+                    If Not rdr Is Nothing Then rdr.Dispose()
                 End Try
             Catch ex As Exception
                 scReturn.Success = False
@@ -685,7 +685,7 @@ Public Class ResourceGroupProxy
                     End While
                 Finally
                     'Always close the reader
-                    If Not rdr Is Nothing Then CType(rdr, IDisposable).Dispose()
+                    If Not rdr Is Nothing Then rdr.Dispose()
                 End Try
             Catch ex As Exception
                 scReturn.Success = False
@@ -734,7 +734,7 @@ Public Class ResourceGroupProxy
                     End While
                 Finally
                     'Always close the reader
-                    If Not rdr Is Nothing Then CType(rdr, IDisposable).Dispose()
+                    If Not rdr Is Nothing Then rdr.Dispose()
                 End Try
             Catch ex As Exception
                 scReturn.Success = False
@@ -783,7 +783,7 @@ Public Class ResourceGroupProxy
                     End While
                 Finally
                     'Always close the reader
-                    If Not rdr Is Nothing Then CType(rdr, IDisposable).Dispose()
+                    If Not rdr Is Nothing Then rdr.Dispose()
                 End Try
             Catch ex As Exception
                 scReturn.Success = False

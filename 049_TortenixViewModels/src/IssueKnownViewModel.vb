@@ -875,7 +875,7 @@ Public Class IssueKnownViewModel
         Return ReplyContext
       Finally
         If IssueKnownProxy IsNot Nothing Then
-          CType(IssueKnownProxy, IDisposable).Dispose()
+          IssueKnownProxy.Dispose()
         End If
       End Try
     Else
