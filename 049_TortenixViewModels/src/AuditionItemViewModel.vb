@@ -1308,13 +1308,12 @@ End Property
 #Region "Update Parent"
 
 ''' <summary>
-''' Every field setter ends here, so a setter needs ParentCollection to be set and its
-''' ParentRecordCardViewModel to be an IUpdateableViewModel. With no parent collection the call
-''' fails with a null reference, and with another record card type the CType throws. The change is
-''' reported to the record card, not handled by this item.
+''' Every field setter ends here, so a setter needs ParentCollection to be set. With no parent
+''' collection the call fails with a null reference. The change is reported to the record card,
+''' not handled by this item.
 ''' </summary>
 Public Overrides Sub PropertyModified(Of P)(ByVal PropertyName As String, ByVal OldValue As P, Optional ByVal SetModified As Boolean = True)
-  CType(ParentCollection.ParentRecordCardViewModel, IUpdateableViewModel).PropertyModified(PropertyName, OldValue, SetModified)
+  ParentCollection.ParentRecordCardViewModel.PropertyModified(PropertyName, OldValue, SetModified)
 End Sub
 
 #End Region

@@ -84,7 +84,7 @@ Partial Public Class EventDelegateViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         ' The ID must belong to an item in vmList. FirstOrDefault gives Nothing when none matches,
         ' and the call is then made on Nothing.
-        CType(vmList.Where(Function(i) i.ID = ID).FirstOrDefault, IBaseViewModel).RaisePropertyChanged("")
+        vmList.Where(Function(i) i.ID = ID).FirstOrDefault.RaisePropertyChanged("")
     End Sub
 
     Public Sub IncrementUpdateStages()

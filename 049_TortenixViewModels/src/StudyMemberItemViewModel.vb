@@ -2991,13 +2991,12 @@ Public Class StudyMemberItemViewModel
                 ' announced here for bindings to re-read them.
                 RaisePropertyChanged(NameOf(TotalDiscount))
                 RaisePropertyChanged(NameOf(TotalCharge))
-                ' This is skipped for an item with no collection or no record card. The record
-                ' card must implement IBaseViewModel; with a record card of another kind, this
-                ' line throws. The names raised belong to
-                ' StudyMemberViewModel, so the enrolment's own formatted totals refresh.
+                ' This is skipped for an item with no collection or no record card. The names
+                ' raised belong to StudyMemberViewModel, so the enrolment's own formatted totals
+                ' refresh.
                 If ParentRecordCardViewModel IsNot Nothing Then
-                    CType(ParentCollection.ParentRecordCardViewModel, IBaseViewModel).RaisePropertyChanged(NameOf(StudyMemberViewModel.TotalCharge_Formatted))
-                    CType(ParentCollection.ParentRecordCardViewModel, IBaseViewModel).RaisePropertyChanged(NameOf(StudyMemberViewModel.TotalDiscount_Formatted))
+                    ParentCollection.ParentRecordCardViewModel.RaisePropertyChanged(NameOf(StudyMemberViewModel.TotalCharge_Formatted))
+                    ParentCollection.ParentRecordCardViewModel.RaisePropertyChanged(NameOf(StudyMemberViewModel.TotalDiscount_Formatted))
                 End If
         End Select
     End Sub

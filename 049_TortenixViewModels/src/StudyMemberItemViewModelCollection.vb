@@ -109,7 +109,7 @@ Public Class StudyMemberItemViewModelCollection
             ' When dependant, the parent's lookup is returned and the setter's value is never
             ' read.
             If Me.IsDependancyViewModel Then
-                Return DirectCast(Me.ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKStudyItemViewModel))("StudyItemLK")
+                Return Me.ParentViewModel.GetValue(Of List(Of LKStudyItemViewModel))("StudyItemLK")
             Else
                 Return m_StudyItemLK
             End If
@@ -122,7 +122,7 @@ Public Class StudyMemberItemViewModelCollection
     Public Overloads ReadOnly Property AvailableStudyItemLK As List(Of LKStudyItemViewModel)
         Get
             If Me.IsDependancyViewModel Then
-                Return DirectCast(Me.ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKStudyItemViewModel))("AvailableStudyItemLK")
+                Return Me.ParentViewModel.GetValue(Of List(Of LKStudyItemViewModel))("AvailableStudyItemLK")
             Else
                 ' StudyItemLK must already be set, e.g. by LoadLookups. Archived pieces are left
                 ' out.

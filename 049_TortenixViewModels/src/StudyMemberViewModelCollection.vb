@@ -88,14 +88,13 @@ Partial Public Class StudyMemberViewModelCollection
   End Function
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
     ' FirstOrDefault gives Nothing when no item in vmList has this ID, and nothing is raised.
-    CType(vmList.Where(Function(amg) amg.ID.Equals(ID)).FirstOrDefault, Core.ViewModels.IBaseViewModel)?.RaisePropertyChanged("")
+    vmList.Where(Function(amg) amg.ID.Equals(ID)).FirstOrDefault?.RaisePropertyChanged("")
   End Sub
   Public Sub IncrementUpdateStages()
     If Not ParentRecordCardViewModel Is Nothing Then
-      ' Adds exactly one stage when any item is dirty, however many items are. The parent must
-      ' implement IUpdateableViewModel.
+      ' Adds exactly one stage when any item is dirty, however many items are.
       If vmList.Where(Function(amn) amn.ItemModelBase IsNot Nothing AndAlso amn.ItemModelBase.IsAddedOrModifiedOrDeleted).Count <> 0 Then
-        CType(ParentRecordCardViewModel, IUpdateableViewModel).UpdateStages += 1
+        ParentRecordCardViewModel.UpdateStages += 1
       End If
     End If
   End Sub
@@ -108,7 +107,7 @@ Partial Public Class StudyMemberViewModelCollection
   Public Property StudyLK As List(Of LKStudyViewModel)
     Get
       If IsDependancyViewModel Then
-        Return CType(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKStudyViewModel))("StudyLK")
+        Return ParentViewModel.GetValue(Of List(Of LKStudyViewModel))("StudyLK")
       Else
         Return m_StudyLK
       End If
@@ -120,7 +119,7 @@ Partial Public Class StudyMemberViewModelCollection
   Public ReadOnly Property AvailableStudyLK As List(Of LKStudyViewModel)
     Get
       If IsDependancyViewModel Then
-        Return CType(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKStudyViewModel))("AvailableStudyLK")
+        Return ParentViewModel.GetValue(Of List(Of LKStudyViewModel))("AvailableStudyLK")
       Else
         ' Throws if StudyLK was never set, because the Where is applied to the list with no null
         ' check. The other Available getters behave the same way, except AvailableContactTagLK.
@@ -131,7 +130,7 @@ Partial Public Class StudyMemberViewModelCollection
   Public Property LeaveReasonLK As List(Of LKLeaveReasonViewModel)
     Get
       If IsDependancyViewModel Then
-        Return CType(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKLeaveReasonViewModel))("LeaveReasonLK")
+        Return ParentViewModel.GetValue(Of List(Of LKLeaveReasonViewModel))("LeaveReasonLK")
       Else
         Return m_LeaveReasonLK
       End If
@@ -143,7 +142,7 @@ Partial Public Class StudyMemberViewModelCollection
   Public ReadOnly Property AvailableLeaveReasonLK As List(Of LKLeaveReasonViewModel)
     Get
       If IsDependancyViewModel Then
-        Return CType(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKLeaveReasonViewModel))("AvailableLeaveReasonLK")
+        Return ParentViewModel.GetValue(Of List(Of LKLeaveReasonViewModel))("AvailableLeaveReasonLK")
       Else
         Return LeaveReasonLK.Where(Function(pal) Not pal.Archive).ToList
       End If
@@ -152,7 +151,7 @@ Partial Public Class StudyMemberViewModelCollection
   Public Property BursaryLK As List(Of LKBursaryViewModel)
     Get
       If IsDependancyViewModel Then
-        Return CType(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKBursaryViewModel))("BursaryLK")
+        Return ParentViewModel.GetValue(Of List(Of LKBursaryViewModel))("BursaryLK")
       Else
         Return m_BursaryLK
       End If
@@ -164,7 +163,7 @@ Partial Public Class StudyMemberViewModelCollection
   Public ReadOnly Property AvailableBursaryLK As List(Of LKBursaryViewModel)
     Get
       If IsDependancyViewModel Then
-        Return CType(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKBursaryViewModel))("AvailableBursaryLK")
+        Return ParentViewModel.GetValue(Of List(Of LKBursaryViewModel))("AvailableBursaryLK")
       Else
         Return BursaryLK.Where(Function(pal) Not pal.Archive).ToList
       End If
@@ -173,7 +172,7 @@ Partial Public Class StudyMemberViewModelCollection
   Public Property VATCodeLK As List(Of LKVATCodeViewModel)
     Get
       If IsDependancyViewModel Then
-        Return CType(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKVATCodeViewModel))("VATCodeLK")
+        Return ParentViewModel.GetValue(Of List(Of LKVATCodeViewModel))("VATCodeLK")
       Else
         Return m_VATCodeLK
       End If
@@ -185,7 +184,7 @@ Partial Public Class StudyMemberViewModelCollection
   Public ReadOnly Property AvailableVATCodeLK As List(Of LKVATCodeViewModel)
     Get
       If IsDependancyViewModel Then
-        Return CType(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKVATCodeViewModel))("AvailableVATCodeLK")
+        Return ParentViewModel.GetValue(Of List(Of LKVATCodeViewModel))("AvailableVATCodeLK")
       Else
         Return VATCodeLK.Where(Function(pal) Not pal.Archive).ToList
       End If
@@ -196,7 +195,7 @@ Partial Public Class StudyMemberViewModelCollection
       If IsDependancyViewModel Then
         ' ContactTagLK is read from the record card, not from ParentViewModel as the other
         ' lookups are.
-        Return CType(ParentRecordCardViewModel, IBaseViewModel).GetValue(Of List(Of LKContactTagViewModel))("ContactTagLK")
+        Return ParentRecordCardViewModel.GetValue(Of List(Of LKContactTagViewModel))("ContactTagLK")
       Else
         Return m_ContactTagLK
       End If
