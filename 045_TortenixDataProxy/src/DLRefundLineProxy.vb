@@ -270,7 +270,7 @@ Public Class DLRefundLineProxy
                     ' Each command is built once and reused for every model, so its parameters
                     ' are cleared before each row.
                     scmdCheck.Parameters.Clear()
-                    scmdCheck.Parameters.AddWithValue("@TransLineID", CStr(m.TransLineID.ToString))
+                    scmdCheck.Parameters.AddWithValue("@TransLineID", m.TransLineID.ToString)
                     Try
                         Using sdr As SqliteDataReader = Await scmdCheck.ExecuteReaderAsync
                             While sdr.Read()
@@ -291,8 +291,8 @@ Public Class DLRefundLineProxy
                 If RecordExists Then
                     scmdUpdate.Parameters.Clear()
                     Try
-                        scmdUpdate.Parameters.AddWithValue("@TransLineID", CStr(m.TransLineID.ToString))
-                        scmdUpdate.Parameters.AddWithValue("@TransID", CStr(m.TransID.ToString))
+                        scmdUpdate.Parameters.AddWithValue("@TransLineID", m.TransLineID.ToString)
+                        scmdUpdate.Parameters.AddWithValue("@TransID", m.TransID.ToString)
                         scmdUpdate.Parameters.AddWithValue("@RefundType", m.RefundType)
                         scmdUpdate.Parameters.AddWithValue("@CardTransaction", ProxyHelper.SetSQLiteNullable(m.CardTransaction, "Guid"))
                         scmdUpdate.Parameters.AddWithValue("@ManualRef", CStr(m.ManualRef))
@@ -319,8 +319,8 @@ Public Class DLRefundLineProxy
                 Else
                     Try
                         scmdInsert.Parameters.Clear()
-                        scmdInsert.Parameters.AddWithValue("@TransLineID", CStr(m.TransLineID.ToString))
-                        scmdInsert.Parameters.AddWithValue("@TransID", CStr(m.TransID.ToString))
+                        scmdInsert.Parameters.AddWithValue("@TransLineID", m.TransLineID.ToString)
+                        scmdInsert.Parameters.AddWithValue("@TransID", m.TransID.ToString)
                         scmdInsert.Parameters.AddWithValue("@RefundType", m.RefundType)
                         scmdInsert.Parameters.AddWithValue("@CardTransaction", ProxyHelper.SetSQLiteNullable(m.CardTransaction, "Guid"))
                         scmdInsert.Parameters.AddWithValue("@ManualRef", CStr(m.ManualRef))
@@ -375,7 +375,7 @@ Public Class DLRefundLineProxy
             Using scmdDelete
                 scmdDelete.CommandType = CommandType.Text
                 Try
-                    scmdDelete.Parameters.AddWithValue("@TransLineID", CStr(TransLineID.ToString))
+                    scmdDelete.Parameters.AddWithValue("@TransLineID", TransLineID.ToString)
                     Await scmdDelete.ExecuteNonQueryAsync
                 Catch ex As Exception
                     UpdReply.Success = False
@@ -388,7 +388,7 @@ Public Class DLRefundLineProxy
             Using scmdUpdate
                 scmdUpdate.CommandType = CommandType.Text
                 Try
-                    scmdUpdate.Parameters.AddWithValue("@TransLineID", CStr(TransLineID.ToString))
+                    scmdUpdate.Parameters.AddWithValue("@TransLineID", TransLineID.ToString)
                     Await scmdUpdate.ExecuteNonQueryAsync
                 Catch ex As Exception
                     UpdReply.Success = False
@@ -512,7 +512,7 @@ Public Class DLRefundLineProxy
         Dim objReply As New ServerLKModelReplyContext(Of LKDLRefundLineModel)
         ' The id text matches the form written by ToString on save. Only rows that are not
         ' deleted are returned.
-        Dim scmdLK As New SqliteCommand(String.Format(LookupSQL(UseMasterDatabase) + " where TransLineID = '{0}' and " & TableName & ".RecordDeleted=0 ", CStr(ID.ToString)), LocalDatabase.LocalDatabaseConnection)
+        Dim scmdLK As New SqliteCommand(String.Format(LookupSQL(UseMasterDatabase) + " where TransLineID = '{0}' and " & TableName & ".RecordDeleted=0 ", ID.ToString), LocalDatabase.LocalDatabaseConnection)
 
         Using scmdLK
             Try
