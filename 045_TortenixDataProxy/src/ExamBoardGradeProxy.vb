@@ -103,8 +103,7 @@ Public Class ExamBoardGradeProxy
 	''' Read a single record of ExamBoardGradeModel from a SqliteDataReader object 
 	''' </summary>
 	Public Shared Function ReadLookup(ByVal sdr As SqliteDataReader) As LKExamBoardGradeModel
-		Dim M As New LKExamBoardGradeModel With {.ExamBoardGrade = Guid.Parse(sdr("ExamBoardGrade")), .ExamBoardGradeDsc = CStr(sdr("ExamBoardGradeDsc")), .ExamBoard = Guid.Parse(sdr("ExamBoard")), .Archive = CBool(sdr("Archive"))}
-		Return M
+		Return New LKExamBoardGradeModel With {.ExamBoardGrade = Guid.Parse(sdr("ExamBoardGrade")), .ExamBoardGradeDsc = CStr(sdr("ExamBoardGradeDsc")), .ExamBoard = Guid.Parse(sdr("ExamBoard")), .Archive = CBool(sdr("Archive"))}
 	End Function
 	''' <summary>
 	''' Get a string containing the SQL command required to select the lookup fields from the local database table

@@ -70,8 +70,7 @@ Public Class LKDLRefundLineViewModel
 
     Public Overrides ReadOnly Property DisplayName() As String
         Get
-            Dim Str As String = GetDisplayName()
-            Return Str
+            Return GetDisplayName()
         End Get
     End Property
 

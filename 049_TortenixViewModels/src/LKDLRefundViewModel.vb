@@ -103,8 +103,7 @@ Public Class LKDLRefundViewModel
 
     Public Overrides ReadOnly Property DisplayName() As String
         Get
-            Dim Str As String = GetDisplayName()
-            Return Str
+            Return GetDisplayName()
         End Get
     End Property
 

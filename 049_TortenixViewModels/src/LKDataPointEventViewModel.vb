@@ -68,8 +68,7 @@ Public Class LKDataPointEventViewModel
 
     Public Overrides ReadOnly Property DisplayName() As String
         Get
-            Dim Str As String = GetDisplayName()
-            Return Str
+            Return GetDisplayName()
         End Get
     End Property
 

@@ -47,8 +47,7 @@ Public Class LKProspectusVenueViewModel
 
     Public Overrides ReadOnly Property DisplayName() As String
         Get
-            Dim Str As String = GetDisplayName()
-            Return Str
+            Return GetDisplayName()
         End Get
     End Property
 

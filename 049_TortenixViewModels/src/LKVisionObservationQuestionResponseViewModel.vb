@@ -61,8 +61,7 @@ Public Class LKVisionObservationQuestionResponseViewModel
 
     Public Overrides ReadOnly Property DisplayName() As String
         Get
-            Dim Str As String = GetDisplayName()
-            Return Str
+            Return GetDisplayName()
         End Get
     End Property
 
