@@ -287,7 +287,7 @@ Partial Public Class DLInvoiceLineViewModel
             Dim CreditValue = NettValue + TransValue
             ' Pending rows (type 560, status "P") add their RequestedValue here on top of what
             ' TotalReceiptValue already sums for type 560, whose filter only drops status "R".
-            Dim TotalReceipts = TotalReceiptValue + Debtor_SelectLedgerViewModelCollection.vmList.Where(Function(x) x.TransType = 560 And x.Status = "P").Sum(Function(x) x.RequestedValue)
+            Dim TotalReceipts = TotalReceiptValue + Debtor_SelectLedgerViewModelCollection.vmList.Where(Function(x) x.TransType = TransTypeEnum.DebtorLedgerRefund And x.Status = "P").Sum(Function(x) x.RequestedValue)
 
             ' Only a negative total gives a refund, returned as a positive amount. For example
             ' NettValue 100, TransValue -30 and TotalReceipts -90 give Calc -20, so RefundDue is
@@ -367,7 +367,7 @@ Partial Public Class DLInvoiceLineViewModel
             ' The parentheses are needed because And binds tighter than Or. Without them the
             ' status "R" exclusion would apply only to type 560 and every type 520 row would be
             ' counted. Returning Nothing gives 0 when there is no ledger.
-            Return Debtor_SelectLedgerViewModelCollection.vmList.Where(Function(x) (x.TransType = 520 Or x.TransType = 560) And x.Status <> "R").Sum(Function(x) x.TransValue)
+            Return Debtor_SelectLedgerViewModelCollection.vmList.Where(Function(x) (x.TransType = TransTypeEnum.DebtorLedgerReceipt Or x.TransType = TransTypeEnum.DebtorLedgerRefund) And x.Status <> "R").Sum(Function(x) x.TransValue)
         End Get
     End Property
     Public ReadOnly Property TotalReceiptValue_Formatted As String
@@ -382,7 +382,7 @@ Partial Public Class DLInvoiceLineViewModel
             If Debtor_SelectLedgerViewModelCollection Is Nothing Then Return String.Format("{0:c}", 0)
             ' Adjustments of type 120 count only when their status is neither "R" nor "P", so a
             ' request still awaiting a decision is not in this total.
-            Return String.Format("{0:c}", Debtor_SelectLedgerViewModelCollection.vmList.Where(Function(x) x.TransType = 120 And x.Status <> "R" And x.Status <> "P").Sum(Function(x) x.TransValue))
+            Return String.Format("{0:c}", Debtor_SelectLedgerViewModelCollection.vmList.Where(Function(x) x.TransType = TransTypeEnum.DebtorLedgerAdjustment And x.Status <> "R" And x.Status <> "P").Sum(Function(x) x.TransValue))
         End Get
     End Property
 

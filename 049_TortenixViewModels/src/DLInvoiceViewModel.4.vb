@@ -695,7 +695,7 @@ Partial Public Class DLInvoiceViewModel
             ' For example, with TransValue 100, a 520 row of -30 with status "A", a 520 row of
             ' -20 with status "P" and a 560 row of -10 with status "R", the result is 70.
             ' RequestedValue rows that are null are skipped by Sum, and an empty match gives 0.
-            Return TransValue + Debtor_SelectLedgerViewModelCollection.vmFilteredList.Where(Function(x) (x.TransType = 520 Or x.TransType = 560) And x.Status = "A").Sum(Function(x) x.RequestedValue).GetValueOrDefault()
+            Return TransValue + Debtor_SelectLedgerViewModelCollection.vmFilteredList.Where(Function(x) (x.TransType = TransTypeEnum.DebtorLedgerReceipt Or x.TransType = TransTypeEnum.DebtorLedgerRefund) And x.Status = "A").Sum(Function(x) x.RequestedValue).GetValueOrDefault()
         End Get
     End Property
 
@@ -728,7 +728,7 @@ Partial Public Class DLInvoiceViewModel
             ' This uses the same rows as Outstanding but keeps every status except "R". With the
             ' example under Outstanding (100, then -30 "A", -20 "P", -10 "R"), this gives 100 - 30
             ' - 20 = 50.
-            Return TransValue + Debtor_SelectLedgerViewModelCollection.vmFilteredList.Where(Function(x) (x.TransType = 520 Or x.TransType = 560) And x.Status <> "R").Sum(Function(x) x.RequestedValue).GetValueOrDefault()
+            Return TransValue + Debtor_SelectLedgerViewModelCollection.vmFilteredList.Where(Function(x) (x.TransType = TransTypeEnum.DebtorLedgerReceipt Or x.TransType = TransTypeEnum.DebtorLedgerRefund) And x.Status <> "R").Sum(Function(x) x.RequestedValue).GetValueOrDefault()
         End Get
     End Property
 

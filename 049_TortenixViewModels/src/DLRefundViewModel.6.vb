@@ -94,7 +94,7 @@ Partial Public Class DLRefundViewModel
 
                 ' Uses the filtered list, unlike the totals below, so a filter on the ledger
                 ' can change the offered refund type.
-                If vm.TransType = 520 AndAlso vm.CardTransRef <> "" Then Return "Via Card or Manual"
+                If vm.TransType = TransTypeEnum.DebtorLedgerReceipt AndAlso vm.CardTransRef <> "" Then Return "Via Card or Manual"
 
             Next
 
@@ -117,7 +117,7 @@ Partial Public Class DLRefundViewModel
             ' Sums type 520 and 560 rows from the full list, skipping status "R" rows and the
             ' row whose TransID equals this refund's TransID, so the refund's own ledger entry
             ' is not counted against itself.
-            Return String.Format("{0:c}", Debtor_SelectLedgerViewModelCollection.vmList.Where(Function(x) (x.TransType = 520 Or x.TransType = 560) And x.Status <> "R" And x.TransID <> TransID).Sum(Function(x) x.TransValue))
+            Return String.Format("{0:c}", Debtor_SelectLedgerViewModelCollection.vmList.Where(Function(x) (x.TransType = TransTypeEnum.DebtorLedgerReceipt Or x.TransType = TransTypeEnum.DebtorLedgerRefund) And x.Status <> "R" And x.TransID <> TransID).Sum(Function(x) x.TransValue))
 
         End Get
     End Property
@@ -133,7 +133,7 @@ Partial Public Class DLRefundViewModel
 
             ' Sums type 120 rows from the full list, skipping status "R" rows. The same filter
             ' is used in NettValue_Formatted, so the two figures stay consistent.
-            Return String.Format("{0:c}", Debtor_SelectLedgerViewModelCollection.vmList.Where(Function(x) (x.TransType = 120) And x.Status <> "R").Sum(Function(x) x.TransValue))
+            Return String.Format("{0:c}", Debtor_SelectLedgerViewModelCollection.vmList.Where(Function(x) (x.TransType = TransTypeEnum.DebtorLedgerAdjustment) And x.Status <> "R").Sum(Function(x) x.TransValue))
 
         End Get
     End Property
@@ -146,7 +146,7 @@ Partial Public Class DLRefundViewModel
             ' The invoice value plus the type 120 total. For example, an invoice of 100.00
             ' with type 120 rows of -15.00 and -5.00 gives 80.00, formatted in the current
             ' culture's currency.
-            Return String.Format("{0:c}", DLInvoiceVewModel.TransValue + (Debtor_SelectLedgerViewModelCollection.vmList.Where(Function(x) (x.TransType = 120) And x.Status <> "R").Sum(Function(x) x.TransValue)))
+            Return String.Format("{0:c}", DLInvoiceVewModel.TransValue + (Debtor_SelectLedgerViewModelCollection.vmList.Where(Function(x) (x.TransType = TransTypeEnum.DebtorLedgerAdjustment) And x.Status <> "R").Sum(Function(x) x.TransValue)))
 
         End Get
     End Property
@@ -412,7 +412,7 @@ Partial Public Class DLRefundViewModel
 
                         For Each vm As Debtor_SelectLedgerViewModel In Debtor_SelectLedgerViewModelCollection.vmFilteredList
 
-                            If vm.TransType = 520 AndAlso vm.CardTransRef <> "" Then
+                            If vm.TransType = TransTypeEnum.DebtorLedgerReceipt AndAlso vm.CardTransRef <> "" Then
                                 Return True
                             End If
 

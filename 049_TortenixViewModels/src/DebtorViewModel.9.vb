@@ -17,7 +17,7 @@ Partial Public Class DebtorViewModel
         If Not IsNothing(Debtor_SelectLedgerViewModelCollection) Then
             ' Only ledger entries with TransType 110 are visited, and for each only the current
             ' invoice's current schedule is saved.
-            For Each parent In (From x In Debtor_SelectLedgerViewModelCollection.vmList Where x.TransType = 110)
+            For Each parent In (From x In Debtor_SelectLedgerViewModelCollection.vmList Where x.TransType = TransTypeEnum.DebtorLedgerInvoice)
                 If Not IsNothing(parent.DLInvoiceViewModelCollection) AndAlso Not IsNothing(parent.DLInvoiceViewModelCollection.CurrentListViewModel.CardScheduleViewModelCollection) Then
                     reply = Await parent.DLInvoiceViewModelCollection.CurrentListViewModel.CardScheduleViewModelCollection.UpdateListAsync
                     If reply.Success Then

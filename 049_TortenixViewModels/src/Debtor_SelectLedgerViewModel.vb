@@ -3516,7 +3516,7 @@ Public Class Debtor_SelectLedgerViewModel
     Get
       ' Types 110 and 120 show the line number as well, for example 12/3. All other types show
       ' only the transaction number.
-      If TransType = 110 Or TransType = 120 Then
+      If TransType = TransTypeEnum.DebtorLedgerInvoice Or TransType = TransTypeEnum.DebtorLedgerAdjustment Then
         Return TransNo & "/" & TransLineNo
       Else
         Return CStr(TransNo)

@@ -218,7 +218,7 @@ Public Class Debtor_SelectLedgerViewModelCollection
   Public Sub SetCurrentInvoiceLine(ByVal ActivityEntryID As Object)
     ' ActivityEntryID must be a Guid or Nothing, because any other type throws on the cast.
     ' Nothing, or no matching invoice row, sets the selection to Nothing.
-    CurrentListViewModel = vmList.Where(Function(x) x.TransType = 110 AndAlso x.SourceID = CType(ActivityEntryID, Guid?)).FirstOrDefault
+    CurrentListViewModel = vmList.Where(Function(x) x.TransType = TransTypeEnum.DebtorLedgerInvoice AndAlso x.SourceID = CType(ActivityEntryID, Guid?)).FirstOrDefault
   End Sub
 
   Public Async Function GetItems(Debtor As Guid) As Task(Of ServerModelListReplyContext(Of Debtor_SelectLedgerModel))

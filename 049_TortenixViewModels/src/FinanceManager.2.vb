@@ -49,7 +49,7 @@ Partial Public Class FinanceManager
                                     If Not .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel Is Nothing Then
                                         ' A credit is offered only for a ledger entry of TransType
                                         ' 110; any other type leaves the result False.
-                                        If .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.TransType = 110 Then 'If Not adjustment
+                                        If .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.TransType = TransTypeEnum.DebtorLedgerInvoice Then 'If Not adjustment
                                             RetVal = True
                                         End If
                                     End If
@@ -58,7 +58,7 @@ Partial Public Class FinanceManager
                         End If
                     End If
                 ElseIf Not Debtor_SelectLedgerViewModel Is Nothing Then
-                    If Debtor_SelectLedgerViewModel.TransType = 110 Then 'If Not adjustment
+                    If Debtor_SelectLedgerViewModel.TransType = TransTypeEnum.DebtorLedgerInvoice Then 'If Not adjustment
                         RetVal = True
                     End If
                 End If
@@ -70,7 +70,7 @@ Partial Public Class FinanceManager
                             With DLInvoiceViewModelCollection.CurrentListViewModel
                                 If Not .Debtor_SelectLedgerViewModelCollection Is Nothing Then
                                     If Not .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel Is Nothing Then
-                                        If .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.TransType = 110 Then 'If Not adjustment
+                                        If .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.TransType = TransTypeEnum.DebtorLedgerInvoice Then 'If Not adjustment
                                             ' Outstanding amount is TransValue minus PaidValue.
                                             ' With TransValue 100, PaidValue 40 and a
                                             ' WriteOffLimit of 75, 60 is outstanding and the
@@ -121,7 +121,7 @@ Partial Public Class FinanceManager
                             With DLInvoiceViewModelCollection.CurrentListViewModel
                                 If Not .Debtor_SelectLedgerViewModelCollection Is Nothing Then
                                     If Not .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel Is Nothing Then
-                                        If .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.TransType = 110 Then 'If Not adjustment
+                                        If .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.TransType = TransTypeEnum.DebtorLedgerInvoice Then 'If Not adjustment
                                             RetVal = True
                                         End If
                                     End If
@@ -148,7 +148,7 @@ Partial Public Class FinanceManager
                                     If Not .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel Is Nothing Then
                                         ' Only a TransType 520 entry with a negative TransValue
                                         ' qualifies. A zero or Nothing value is not offered.
-                                        If .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.TransType = 520 Then 'If Not Refund
+                                        If .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.TransType = TransTypeEnum.DebtorLedgerReceipt Then 'If Not Refund
                                             Dim TransValue As Decimal? = .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.TransValue
                                             Dim IsRefund As Boolean? = TransValue < 0
                                             If IsRefund Then
@@ -181,7 +181,7 @@ Partial Public Class FinanceManager
                             With DLInvoiceViewModelCollection.CurrentListViewModel
                                 If Not .Debtor_SelectLedgerViewModelCollection Is Nothing Then
                                     If Not .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel Is Nothing Then
-                                        If .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.TransType = 520 Then 'If Not Refund
+                                        If .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.TransType = TransTypeEnum.DebtorLedgerReceipt Then 'If Not Refund
                                             Dim TransValue As Decimal? = .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.TransValue
                                             Dim IsRefund As Boolean? = TransValue < 0
                                             If IsRefund Then
@@ -215,7 +215,7 @@ Partial Public Class FinanceManager
                         With DLInvoiceViewModelCollection.CurrentListViewModel
                             If Not .Debtor_SelectLedgerViewModelCollection Is Nothing Then
                                 If Not .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel Is Nothing Then
-                                    If .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.TransType = 110 Then 'If Not adjustment
+                                    If .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.TransType = TransTypeEnum.DebtorLedgerInvoice Then 'If Not adjustment
                                         RetVal = True
                                     End If
                                 End If
@@ -234,7 +234,7 @@ Partial Public Class FinanceManager
                                         ' Only TransType 120 entries can be cancelled. Among
                                         ' those, only status "A" or "P" is offered, and any other
                                         ' status is refused.
-                                        If .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.TransType = 120 Then 'If Canxable adjustment
+                                        If .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.TransType = TransTypeEnum.DebtorLedgerAdjustment Then 'If Canxable adjustment
                                             If .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.Status = "A" Or .Debtor_SelectLedgerViewModelCollection.CurrentListViewModel.Status = "P" Then 'If Adjustment has not already been cancelled
                                                 'If Adjustment is available for cance
                                                 RetVal = True

@@ -64,7 +64,7 @@ Partial Public Class FinanceManager
             .CreatedBy = EnsembleViewModel.CurrentUser.ContactModel.ContactID
             .CreatedByName = String.Concat(EnsembleViewModel.CurrentUser.ContactModel.FirstName, " ", EnsembleViewModel.CurrentUser.ContactModel.LastName)
             .Narrative1 = DLRefundViewModel.Narrative
-            .TransType = 560
+            .TransType = TransTypeEnum.DebtorLedgerRefund
             .TransID = DLRefundViewModel.TransID
           End With
           PostTransactionViewModel.DLInvoiceViewModel.Debtor_SelectLedgerViewModelCollection.Add(Debtor_SelectLedgerModel)
@@ -175,7 +175,7 @@ Partial Public Class FinanceManager
           .CreatedBy = EnsembleViewModel.CurrentUser.ContactModel.ContactID
           .CreatedByName = String.Concat(EnsembleViewModel.CurrentUser.ContactModel.FirstName, " ", EnsembleViewModel.CurrentUser.ContactModel.LastName)
           .Narrative1 = DLReceiptViewModel.Narrative
-          .TransType = 520
+          .TransType = TransTypeEnum.DebtorLedgerReceipt
           .TransID = DLReceiptViewModel.TransID
         End With
         PostTransactionViewModel.DLInvoiceViewModel.Debtor_SelectLedgerViewModelCollection.Add(Debtor_SelectLedgerModel)
