@@ -35,7 +35,7 @@ Partial Public Class ActivityPlanViewModel
                         ' Only category 10 keeps the rate already set on the current year. Any
                         ' other category clears it, so a rate from the old service type does not
                         ' stay under the new one.
-                        If ServiceType_ServiceTypeCategory <> 10 Then
+                        If ServiceType_ServiceTypeCategory <> ServiceTypeCategoryEnum.IndirectTuition Then
                             CurrentActivityPlanYearViewModel.ActivityRate = Nothing
                         End If
 

@@ -35,14 +35,14 @@ Partial Public Class ActivityPlanViewModel
                 End If
             Case "PupilID"
                 ' Category 8 hides the pupil field; every other category shows it.
-                If ServiceType_ServiceTypeCategory <> 8 Then
+                If ServiceType_ServiceTypeCategory <> ServiceTypeCategoryEnum.PupilTuition Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Enabled
                 Else
                     Return TortenixCoreEnums.CheckVisibilityEnum.Hidden
                 End If
             Case "GroupID"
                 ' Category 4 hides the group field; every other category shows it.
-                If ServiceType_ServiceTypeCategory <> 4 Then
+                If ServiceType_ServiceTypeCategory <> ServiceTypeCategoryEnum.GroupMembership Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Enabled
                 Else
                     Return TortenixCoreEnums.CheckVisibilityEnum.Hidden
@@ -62,19 +62,19 @@ Partial Public Class ActivityPlanViewModel
                 Return TortenixCoreEnums.CheckVisibilityEnum.Enabled
             Case "ActivityRate"
                 ' Category 10 hides the rate, order number and discount fields alike.
-                If ServiceType_ServiceTypeCategory <> 10 Then
+                If ServiceType_ServiceTypeCategory <> ServiceTypeCategoryEnum.IndirectTuition Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Enabled
                 Else
                     Return TortenixCoreEnums.CheckVisibilityEnum.Hidden
                 End If
             Case "OrderNo"
-                If ServiceType_ServiceTypeCategory <> 10 Then
+                If ServiceType_ServiceTypeCategory <> ServiceTypeCategoryEnum.IndirectTuition Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Enabled
                 Else
                     Return TortenixCoreEnums.CheckVisibilityEnum.Hidden
                 End If
             Case "Discount"
-                If ServiceType_ServiceTypeCategory <> 10 Then
+                If ServiceType_ServiceTypeCategory <> ServiceTypeCategoryEnum.IndirectTuition Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Enabled
                 Else
                     Return TortenixCoreEnums.CheckVisibilityEnum.Hidden

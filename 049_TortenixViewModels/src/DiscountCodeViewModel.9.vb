@@ -672,7 +672,7 @@ Partial Public Class DiscountCodeViewModel
                 If ServiceType_IsChecked Then
                     ' Shown only when a service type is checked and its category is 3. Any other
                     ' category, or no service type, hides it.
-                    If ServiceType_ServiceTypeCategory = 3 Then
+                    If ServiceType_ServiceTypeCategory = ServiceTypeCategoryEnum.SchoolDirectTuition Then
                         Return TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Else
                         Return TortenixCoreEnums.CheckVisibilityEnum.Hidden
@@ -682,7 +682,7 @@ Partial Public Class DiscountCodeViewModel
             Case "EventID"
                 If ServiceType_IsChecked Then
                     ' Same rule as ActivityPlan, with category 2.
-                    If ServiceType_ServiceTypeCategory = 2 Then
+                    If ServiceType_ServiceTypeCategory = ServiceTypeCategoryEnum.Events Then
                         Return TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Else
                         Return TortenixCoreEnums.CheckVisibilityEnum.Hidden
@@ -693,7 +693,7 @@ Partial Public Class DiscountCodeViewModel
             Case "Audition"
                 If ServiceType_IsChecked Then
                     ' Same rule, with category 5.
-                    If ServiceType_ServiceTypeCategory = 5 Then
+                    If ServiceType_ServiceTypeCategory = ServiceTypeCategoryEnum.Auditions Then
                         Return TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Else
                         Return TortenixCoreEnums.CheckVisibilityEnum.Hidden
@@ -704,7 +704,7 @@ Partial Public Class DiscountCodeViewModel
             Case "ExamSession"
                 If ServiceType_IsChecked Then
                     ' Same rule, with category 7.
-                    If ServiceType_ServiceTypeCategory = 7 Then
+                    If ServiceType_ServiceTypeCategory = ServiceTypeCategoryEnum.ExamsSessions Then
                         Return TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Else
                         Return TortenixCoreEnums.CheckVisibilityEnum.Hidden

@@ -52,11 +52,11 @@ Partial Public Class EventViewModel
             LedgerCode = AvailableLedgerCodeLK(0).ID
             ' Only service types with ServiceTypeCategory 2 count, the same rule OKToSave
             ' enforces.
-            If AvailableServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = 2).Count = 0 Then
+            If AvailableServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategoryEnum.Events).Count = 0 Then
                 DisplayErrorMessage("Add New Event", "Before adding new Events you must first create at least one Service Type with an Event Category")
                 Return False
             Else
-                ServiceType = AvailableServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = 2).FirstOrDefault.ID
+                ServiceType = AvailableServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategoryEnum.Events).FirstOrDefault.ID
                 If AvailableVATCodeLK.Count = 0 Then
                     DisplayErrorMessage("Add New Event", "Before adding new Events you must first create at least one VAT Code")
                     Return False
@@ -81,7 +81,7 @@ Partial Public Class EventViewModel
         Dim oReply As New CommandReplyContext(True)
         ' In Visual Basic a Nothing string equals "", so a missing name fails here too.
         If EventDsc = "" Then oReply.SetError("Save Event", "Please assign the Event a name", "")
-        If Not (ServiceType_ServiceTypeCategory = 2) Then oReply.SetError("Save Event", "Please select a Service Type with an Event Category Type", "")
+        If Not (ServiceType_ServiceTypeCategory = ServiceTypeCategoryEnum.Events) Then oReply.SetError("Save Event", "Please select a Service Type with an Event Category Type", "")
         ' An equal start and end date is allowed; only an end before the start is rejected.
         If EndDate < StartDate Then oReply.SetError("Save Event", "Please ensure the Event date range is correct", "")
         Return oReply

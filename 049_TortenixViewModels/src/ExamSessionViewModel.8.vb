@@ -57,13 +57,13 @@ Partial Public Class ExamSessionViewModel
         ExamBoard = AvailableExamBoardLK(0).ID
 
         'Exam Service Type
-        If AvailableServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = 7).Count = 0 Then
+        If AvailableServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategoryEnum.ExamsSessions).Count = 0 Then
             DisplayErrorMessage("Add New ExamSession", "Before adding new SExamSessions you must first create at least one Service Type with an ExamSession Category")
             Return False
         End If
         ' This uses the same filter as the check above, so FirstOrDefault cannot return
         ' Nothing here.
-        ServiceType = AvailableServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = 7).FirstOrDefault.ID
+        ServiceType = AvailableServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategoryEnum.ExamsSessions).FirstOrDefault.ID
 
         'VAT Code
         If AvailableVATCodeLK.Count = 0 Then
@@ -88,7 +88,7 @@ Partial Public Class ExamSessionViewModel
             ' Only service type lookups are offered, and only those with category 7, the
             ' category SetDefaults picks from and OKToSave requires. Every other list type, or
             ' a missing ServiceTypeLK, gets Nothing.
-            Return CType(ServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = 7), IEnumerable(Of ListType))
+            Return CType(ServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategoryEnum.ExamsSessions), IEnumerable(Of ListType))
         Else
             Return Nothing
         End If
@@ -103,7 +103,7 @@ Partial Public Class ExamSessionViewModel
         If Me.ExamSessionDsc = "" Then
             tempReply.SetError("Save ExamSession", "Please assign the ExamSession a name", "")
         End If
-        If Me.ServiceType_ServiceTypeCategory <> 7 Then
+        If Me.ServiceType_ServiceTypeCategory <> ServiceTypeCategoryEnum.ExamsSessions Then
             tempReply.SetError("Save ExamSession", "Please select a Service Type with an Exam Category Type", "")
         End If
         ' Equal start and end dates pass; only an end before the start is rejected.

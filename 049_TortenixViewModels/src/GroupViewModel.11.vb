@@ -591,11 +591,11 @@ Public Overrides Function SetDefaults() As Boolean
 
     ' Category 4 is the same value OKToSave requires, so the default service type already
     ' passes that save check.
-    If AvailableServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = 4).Count = 0 Then
+    If AvailableServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategoryEnum.GroupMembership).Count = 0 Then
         BaseViewModel.DisplayErrorMessage("Add New Group", "Before adding new Groups you must first create at least one Service Type with an Group Category")
         Return False
     Else
-        ServiceType = AvailableServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = 4).FirstOrDefault().ID
+        ServiceType = AvailableServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategoryEnum.GroupMembership).FirstOrDefault().ID
     End If
 
     If AvailableVATCodeLK.Count = 0 Then
@@ -630,7 +630,7 @@ Protected Overrides Function OKToSave() As ServerReplyContext
 
     ' Both checks run, so a group with no name and the wrong service type category is rejected
     ' on both counts.
-    If ServiceType_ServiceTypeCategory <> 4 Then context.SetError("Save Group", "Please select a Service Type with an Group Category Type")
+    If ServiceType_ServiceTypeCategory <> ServiceTypeCategoryEnum.GroupMembership Then context.SetError("Save Group", "Please select a Service Type with an Group Category Type")
 
     Return context
 

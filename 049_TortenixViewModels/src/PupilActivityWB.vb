@@ -549,7 +549,7 @@ Public Class PupilActivityWB
                 ErrorAction("Cross Ref failed " & SReply.ErrorContext.Message)
                 Return False
             End If
-            Dim CentreServiceType As LKServiceTypeModel = SReply.ModelList.Where(Function(x) x.ServiceTypeCategory = 1).FirstOrDefault
+            Dim CentreServiceType As LKServiceTypeModel = SReply.ModelList.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategoryEnum.CentreDirectTuition).FirstOrDefault
             If CentreServiceType IsNot Nothing Then
                 Parent.CentreDirectServiceType = CentreServiceType.ServiceType
             Else
@@ -565,7 +565,7 @@ Public Class PupilActivityWB
                 ErrorAction("Cross Ref failed " & SReply.ErrorContext.Message)
                 Return False
             End If
-            Dim SchoolServiceType = SReply.ModelList.Where(Function(x) x.ServiceTypeCategory = 3).FirstOrDefault
+            Dim SchoolServiceType = SReply.ModelList.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategoryEnum.SchoolDirectTuition).FirstOrDefault
             If SchoolServiceType IsNot Nothing Then
                 Parent.SchoolDirectServiceType = SchoolServiceType.ServiceType
             Else

@@ -420,7 +420,7 @@ SkipTeacher:
                 ErrorAction("Cross Ref failed " & ContextServices.ErrorContext.Message)
                 Return False
             End If
-            Dim CentreServiceType As LKServiceTypeModel = ContextServices.ModelList.Where(Function(x) x.ServiceTypeCategory = 1).FirstOrDefault
+            Dim CentreServiceType As LKServiceTypeModel = ContextServices.ModelList.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategoryEnum.CentreDirectTuition).FirstOrDefault
             If CentreServiceType IsNot Nothing Then
                 Parent.CentreDirectServiceType = CentreServiceType.ServiceType
             Else
@@ -435,7 +435,7 @@ SkipTeacher:
                 ErrorAction("Cross Ref failed " & ContextServices.ErrorContext.Message)
                 Return False
             End If
-            Dim SchoolServiceType As LKServiceTypeModel = ContextServices.ModelList.Where(Function(x) x.ServiceTypeCategory = 3).FirstOrDefault
+            Dim SchoolServiceType As LKServiceTypeModel = ContextServices.ModelList.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategoryEnum.SchoolDirectTuition).FirstOrDefault
             If SchoolServiceType IsNot Nothing Then
                 Parent.SchoolDirectServiceType = SchoolServiceType.ServiceType
             Else

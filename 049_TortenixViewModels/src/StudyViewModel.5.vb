@@ -46,14 +46,14 @@ Partial Public Class StudyViewModel
         StudyStatus = "L"
         ' A new study is refused unless some service type has category 9. Returning False stops
         ' the add and shows the message instead.
-        If AvailableServiceTypeLK.Where(Function(x As LKServiceTypeViewModel) x.ServiceTypeCategory = 9).Count = 0 Then
+        If AvailableServiceTypeLK.Where(Function(x As LKServiceTypeViewModel) x.ServiceTypeCategory = ServiceTypeCategoryEnum.Study).Count = 0 Then
             DisplayErrorMessage("Add New Study", "Before adding new Studies you must first create at least one Service Type with an Study Category")
             Return False
         Else
             ' FirstOrDefault cannot return Nothing here because the check above found at least one
             ' match. The default is the first category 9 type in list order, so reordering the
             ' list changes the default.
-            ServiceType = AvailableServiceTypeLK.Where(Function(x As LKServiceTypeViewModel) x.ServiceTypeCategory = 9).FirstOrDefault.ID
+            ServiceType = AvailableServiceTypeLK.Where(Function(x As LKServiceTypeViewModel) x.ServiceTypeCategory = ServiceTypeCategoryEnum.Study).FirstOrDefault.ID
             Task.Run(Async Function()
                          StudyMemberViewModelCollection.Modified = False
                      End Function)
@@ -71,7 +71,7 @@ Partial Public Class StudyViewModel
         If StudyDsc = "" Then Result.SetError("Save Study", "Please assign the Study a name")
         ' Category 9 is the same value tested in SetDefaults and GetAvailableLK. Keep all three in
         ' step if the category changes.
-        If Me.ServiceType_ServiceTypeCategory <> 9 Then Result.SetError("Save Study", "Please select a Service Type with an Study Category Type")
+        If Me.ServiceType_ServiceTypeCategory <> ServiceTypeCategoryEnum.Study Then Result.SetError("Save Study", "Please select a Service Type with an Study Category Type")
         ' Equal start and end dates pass, so a one-day study is allowed. Only an end date strictly
         ' before the start date is rejected.
         If EndDate < StartDate Then Result.SetError("Save Study", "Please ensure the Study date range is correct")
@@ -130,7 +130,7 @@ Partial Public Class StudyViewModel
         If GetType(ListType) Is GetType(LKServiceTypeViewModel) AndAlso ServiceTypeLK IsNot Nothing Then
             ' Where is evaluated lazily. The filter runs each time the result is enumerated, so it
             ' reflects ServiceTypeLK at that moment, not when this method was called.
-            Return ServiceTypeLK.Where(Function(LK) LK.ServiceTypeCategory = 9)
+            Return ServiceTypeLK.Where(Function(LK) LK.ServiceTypeCategory = ServiceTypeCategoryEnum.Study)
         Else
             Return Nothing
         End If

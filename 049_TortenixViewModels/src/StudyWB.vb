@@ -192,7 +192,7 @@ Public Class StudyWB
             End If
             ' Takes the first service type with category 9. If there is none, the import
             ' stops, because new groups need a service type.
-            Dim st = LRC.ModelList.Where(Function(x) x.ServiceTypeCategory = 9).FirstOrDefault()
+            Dim st = LRC.ModelList.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategoryEnum.Study).FirstOrDefault()
             If st IsNot Nothing Then
                 Parent.GroupServiceType = st.ServiceType
             Else
