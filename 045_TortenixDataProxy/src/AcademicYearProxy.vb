@@ -112,8 +112,7 @@ Public Class AcademicYearProxy
 
     Public Async Function GetAcademicYearListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of AcademicYearModel))
         Dim QueryString As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim ret As ServerModelListReplyContext(Of AcademicYearModel) = Await MyBase.GetListAsync(Of AcademicYearModel)("AcademicYear/GetAcademicYearListAsync", QueryString, UseMaster).ConfigureAwait(False)
-        Return ret
+        Return Await MyBase.GetListAsync(Of AcademicYearModel)("AcademicYear/GetAcademicYearListAsync", QueryString, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetAcademicYearAsync(AcademicYear As System.Guid, AcademicYearDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of AcademicYearModel))
@@ -144,8 +143,7 @@ Public Class AcademicYearProxy
     Public Async Function GetAcademicYearToSyncAsync(LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncAcademicYearModel))
         Dim ValRes As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If ValRes.Success Then
-            Dim ret As ServerLKModelListReplyContext(Of syncAcademicYearModel) = Await MyBase.GetToSyncAsync(Of syncAcademicYearModel)("AcademicYear", CType(ValRes.ReplyObject, Boolean), LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return ret
+            Return Await MyBase.GetToSyncAsync(Of syncAcademicYearModel)("AcademicYear", CType(ValRes.ReplyObject, Boolean), LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim ret As New ServerLKModelListReplyContext(Of syncAcademicYearModel)
             ret.SetError(ValRes.ErrorContext, "")

@@ -145,18 +145,15 @@ Inherits TortenixBaseProxy
 Public Async Function GetAcademicYearTermListAsync(ByVal IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of AcademicYearTermModel))
     ' The boolean is formatted as True or False. Offset and Take page the server list.
     Dim queryParam As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-    Dim rpm As ServerModelListReplyContext(Of AcademicYearTermModel) = Await GetListAsync(Of AcademicYearTermModel)("AcademicYearTerm/GetAcademicYearTermListAsync", queryParam, UseMaster).ConfigureAwait(False)
-    Return rpm
+    Return Await GetListAsync(Of AcademicYearTermModel)("AcademicYearTerm/GetAcademicYearTermListAsync", queryParam, UseMaster).ConfigureAwait(False)
     End Function
 Public Async Function GetAcademicYearTermAsync(ByVal AcademicYearTerm As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of AcademicYearTermModel))
     Dim queryParam As String = String.Format("AcademicYearTerm={0}", AcademicYearTerm)
-    Dim rpm As ServerModelReplyContext(Of AcademicYearTermModel) = Await GetAsync(Of AcademicYearTermModel)("AcademicYearTerm", queryParam, UseMaster).ConfigureAwait(False)
-    Return rpm
+    Return Await GetAsync(Of AcademicYearTermModel)("AcademicYearTerm", queryParam, UseMaster).ConfigureAwait(False)
     End Function
 Public Async Function GetAcademicYearTermByAcademicYearAsync(ByVal AcademicYear As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of AcademicYearTermModel))
     Dim queryParam As String = String.Format("AcademicYear={0}", AcademicYear)
-    Dim rpm As ServerModelListReplyContext(Of AcademicYearTermModel) = Await GetListAsync(Of AcademicYearTermModel)("AcademicYearTerm/GetAcademicYearTermByAcademicYearAsync", queryParam, UseMaster).ConfigureAwait(False)
-    Return rpm
+    Return Await GetListAsync(Of AcademicYearTermModel)("AcademicYearTerm/GetAcademicYearTermByAcademicYearAsync", queryParam, UseMaster).ConfigureAwait(False)
     End Function
 #End Region
 #Region "Update AcademicYearTerm Functions"
@@ -194,8 +191,7 @@ Public Async Function GetAcademicYearTermToSyncAsync(ByVal LastSyncDateTime As D
     ' The table is validated first; its just-created flag is forwarded to GetToSyncAsync.
     Dim rp As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
     If rp.Success = True Then
-        Dim rpm As ServerLKModelListReplyContext(Of syncAcademicYearTermModel) = Await GetToSyncAsync(Of syncAcademicYearTermModel)("AcademicYearTerm", rp.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-        Return rpm
+        Return Await GetToSyncAsync(Of syncAcademicYearTermModel)("AcademicYearTerm", rp.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
     Else
         Dim rpm As New ServerLKModelListReplyContext(Of syncAcademicYearTermModel)
         rpm.SetError(rp.ErrorContext, "")

@@ -6,14 +6,12 @@ Partial Public Class ActivityLevelProxy
     Public Async Function GetActivityLevelListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As _
     Task(Of ServerModelListReplyContext(Of ActivityLevelModel))
         Dim _Params As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim _Reply = Await GetListAsync(Of ActivityLevelModel)("ActivityLevel/GetActivityLevelListAsync", _Params, UseMaster).ConfigureAwait(False)
-        Return _Reply
+        Return Await GetListAsync(Of ActivityLevelModel)("ActivityLevel/GetActivityLevelListAsync", _Params, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function GetActivityLevelAsync(ActivityLevel As Guid, Optional UseMaster As Boolean = False) As _
     Task(Of ServerModelReplyContext(Of ActivityLevelModel))
         Dim _Params As String = $"ActivityLevel={ActivityLevel}"
-        Dim _Reply = Await GetAsync(Of ActivityLevelModel)("ActivityLevel", _Params, UseMaster).ConfigureAwait(False)
-        Return _Reply
+        Return Await GetAsync(Of ActivityLevelModel)("ActivityLevel", _Params, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function UpdateActivityLevelAsync(ActivityLevelModel As ActivityLevelModel, Optional UseMaster As Boolean = False) As _
     Task(Of ServerReplyContext)
@@ -36,8 +34,7 @@ Partial Public Class ActivityLevelProxy
     End Function
     Public Async Function UpdateActivityLevelToSyncAsync(RecordInSync As Boolean, syncActivityLevelModel As syncActivityLevelModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
 
-        Dim _Reply = Await UpdateActivityLevelListToSyncAsync(RecordInSync, New List(Of syncActivityLevelModel) From {syncActivityLevelModel}, UseMasterDatabase)
-        Return _Reply
+        Return Await UpdateActivityLevelListToSyncAsync(RecordInSync, New List(Of syncActivityLevelModel) From {syncActivityLevelModel}, UseMasterDatabase)
 
     End Function
     Public Async Function UpdateActivityLevelListToSyncAsync(RecordInSync As Boolean, syncActivityLevelModels As List(Of syncActivityLevelModel), Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)

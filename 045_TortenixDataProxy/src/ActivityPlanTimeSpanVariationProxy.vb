@@ -141,21 +141,18 @@ Public Class ActivityPlanTimeSpanVariationProxy
         ' Values are sent as a query string. Booleans format as True/False, for example
         ' IncludeArchive=True&Offset=0&Take=50.
         Dim parameters = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim res = Await Me.GetListAsync(Of ActivityPlanTimeSpanVariationModel)("ActivityPlanTimeSpanVariation/GetActivityPlanTimeSpanVariationListAsync", parameters, UseMaster).ConfigureAwait(False)
-        Return res
+        Return Await Me.GetListAsync(Of ActivityPlanTimeSpanVariationModel)("ActivityPlanTimeSpanVariation/GetActivityPlanTimeSpanVariationListAsync", parameters, UseMaster).ConfigureAwait(False)
 
     End Function
 
     Public Async Function GetActivityPlanTimeSpanVariationAsync(ByVal ActivityPlanTimeSpanVariation As Guid, Optional UseMaster As Boolean = False) As Threading.Tasks.Task(Of ServerModelReplyContext(Of ActivityPlanTimeSpanVariationModel))
         Dim parameters = String.Format("ActivityPlanTimeSpanVariation={0}", ActivityPlanTimeSpanVariation)
-        Dim res = Await Me.GetAsync(Of ActivityPlanTimeSpanVariationModel)("ActivityPlanTimeSpanVariation", parameters, UseMaster).ConfigureAwait(False)
-        Return res
+        Return Await Me.GetAsync(Of ActivityPlanTimeSpanVariationModel)("ActivityPlanTimeSpanVariation", parameters, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetActivityPlanTimeSpanVariationByActivityPlanTimeSpanAsync(ByVal ActivityPlanTimeSpan As Guid, Optional UseMaster As Boolean = False) As Threading.Tasks.Task(Of ServerModelListReplyContext(Of ActivityPlanTimeSpanVariationModel))
         Dim parameters = String.Format("ActivityPlanTimeSpan={0}", ActivityPlanTimeSpan)
-        Dim res = Await Me.GetListAsync(Of ActivityPlanTimeSpanVariationModel)("ActivityPlanTimeSpanVariation/GetActivityPlanTimeSpanVariationByActivityPlanTimeSpanAsync", parameters, UseMaster).ConfigureAwait(False)
-        Return res
+        Return Await Me.GetListAsync(Of ActivityPlanTimeSpanVariationModel)("ActivityPlanTimeSpanVariation/GetActivityPlanTimeSpanVariationByActivityPlanTimeSpanAsync", parameters, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateActivityPlanTimeSpanVariationAsync(ByVal ActivityPlanTimeSpanVariationModel As ActivityPlanTimeSpanVariationModel, Optional UseMaster As Boolean = False) As Threading.Tasks.Task(Of ServerReplyContext)
@@ -192,8 +189,7 @@ Public Class ActivityPlanTimeSpanVariationProxy
         ' whether the table was just rebuilt.
         Dim _ValidateLocalTable = Me.ValidateLocalTable(UseMasterDatabase)
         If _ValidateLocalTable.Success = True Then
-            Dim res = Await Me.GetToSyncAsync(Of syncActivityPlanTimeSpanVariationModel)("ActivityPlanTimeSpanVariation", _ValidateLocalTable.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return res
+            Return Await Me.GetToSyncAsync(Of syncActivityPlanTimeSpanVariationModel)("ActivityPlanTimeSpanVariation", _ValidateLocalTable.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim res As New ServerLKModelListReplyContext(Of syncActivityPlanTimeSpanVariationModel)
             res.SetError(_ValidateLocalTable.ErrorContext, "")

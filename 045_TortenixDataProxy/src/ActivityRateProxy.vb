@@ -118,8 +118,7 @@ Public Class ActivityRateProxy
     Dim local_tPrefix As String = "tblActivityRate"
     If UseMasterDatabase = True Then local_tPrefix += "Master"
 
-    Dim myStr As String = "Select * from " & local_tPrefix
-    Return myStr
+    Return "Select * from " & local_tPrefix
 
 
 
@@ -133,14 +132,12 @@ Public Class ActivityRateProxy
   Public Async Function GetActivityRateListAsync(ByVal IncludeArchive As Boolean, ByVal Offset As Integer, ByVal Take As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ActivityRateModel))
 
     Dim ObjectParams As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-    Dim myReply As ServerModelListReplyContext(Of ActivityRateModel) = Await GetListAsync(Of ActivityRateModel)("ActivityRate/GetActivityRateListAsync", ObjectParams, UseMaster).ConfigureAwait(False)
-    Return myReply
+    Return Await GetListAsync(Of ActivityRateModel)("ActivityRate/GetActivityRateListAsync", ObjectParams, UseMaster).ConfigureAwait(False)
   End Function
   Public Async Function GetActivityRateAsync(ByVal ActivityRate As Guid, ByVal ActivityRateDependantsMask As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of ActivityRateModel))
 
     Dim ObjectParams As String = String.Format("ActivityRate={0}&ActivityRateDependantsMask={1}", ActivityRate, ActivityRateDependantsMask)
-    Dim myReply As ServerModelReplyContext(Of ActivityRateModel) = Await GetAsync(Of ActivityRateModel)("ActivityRate", ObjectParams, UseMaster).ConfigureAwait(False)
-    Return myReply
+    Return Await GetAsync(Of ActivityRateModel)("ActivityRate", ObjectParams, UseMaster).ConfigureAwait(False)
   End Function
 
 

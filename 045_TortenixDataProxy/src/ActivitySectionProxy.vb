@@ -133,13 +133,11 @@ Public Class ActivitySectionProxy
         ' Booleans format as True or False, for example IncludeArchive=False&Offset=0&Take=50.
         ' Offset and Take page the list on the server.
         Dim Parameters As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim Reply As ServerModelListReplyContext(Of ActivitySectionModel) = Await GetListAsync(Of ActivitySectionModel)("ActivitySection/GetActivitySectionListAsync", Parameters, UseMaster).ConfigureAwait(False)
-        Return Reply
+        Return Await GetListAsync(Of ActivitySectionModel)("ActivitySection/GetActivitySectionListAsync", Parameters, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function GetActivitySectionAsync(ByVal ActivitySection As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of ActivitySectionModel))
         Dim Parameters As String = String.Format("ActivitySection={0}", ActivitySection)
-        Dim Reply As ServerModelReplyContext(Of ActivitySectionModel) = Await GetAsync(Of ActivitySectionModel)("ActivitySection", Parameters, UseMaster).ConfigureAwait(False)
-        Return Reply
+        Return Await GetAsync(Of ActivitySectionModel)("ActivitySection", Parameters, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function UpdateActivitySectionAsync(ByVal ActivitySectionModel As ActivitySectionModel, Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
         Dim Reply As ServerReplyContext = Await UpdateAsync(Of ActivitySectionModel)("ActivitySection", ActivitySectionModel, UseMaster).ConfigureAwait(False)

@@ -219,8 +219,7 @@ Public Class AreaProxy : Inherits TortenixBaseProxy
   Public Async Function UpdateAreaToSyncAsync(RecordInSync As Boolean, syncAreaModel As syncAreaModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
     Dim theModels As New List(Of syncAreaModel)
     theModels.Add(syncAreaModel)
-    Dim theResults = Await UpdateAreaListToSyncAsync(RecordInSync, theModels, UseMasterDatabase)
-    Return theResults
+    Return Await UpdateAreaListToSyncAsync(RecordInSync, theModels, UseMasterDatabase)
   End Function
 
   Public Async Function UpdateAreaListToSyncAsync(RecordInSync As Boolean, syncAreaModels As List(Of syncAreaModel), Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)

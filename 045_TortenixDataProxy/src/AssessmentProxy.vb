@@ -108,8 +108,7 @@ Public Class AssessmentProxy
     Public Function LookupSQL(Optional UseMasterDatabase As Boolean = False) As String
         Dim TableName As String = "tblAssessment"
         If UseMasterDatabase Then TableName &= "Master"
-        Dim sql As String = "Select * from " & TableName & ""
-        Return sql
+        Return "Select * from " & TableName & ""
 
     End Function
 

@@ -237,8 +237,7 @@ Public Class AuditionApplicantItemProxy
     If UseMasterDatabase Then tableName &= "Master"
     ' Returns the bare Select with no where clause, and every caller appends its own " where
     ' ...".
-    Dim sql As String = "Select * from " & tableName & ""
-    Return sql
+    Return "Select * from " & tableName & ""
   End Function
 
 #Region " AuditionApplicantItemGet(s) "

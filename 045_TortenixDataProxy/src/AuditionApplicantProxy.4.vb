@@ -8,33 +8,28 @@ Partial Public Class AuditionApplicantProxy
     ' A Guid formats in the default hyphenated form and an Integer as digits with an optional
     ' minus sign, so neither value needs URL encoding.
     Dim args As String = $"Debtor={Debtor}&AuditionApplicantDependantsMask={AuditionApplicantDependantsMask}"
-    Dim res = Await GetListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantByDebtorAsync", args, UseMaster).ConfigureAwait(False)
-    Return res
+    Return Await GetListAsync(Of AuditionApplicantModel)("AuditionApplicant/GetAuditionApplicantByDebtorAsync", args, UseMaster).ConfigureAwait(False)
   End Function
 
   Public Async Function GetAuditionApplicantExperienceAsync(AuditionApplicant As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerObjectReplyContext(Of String))
     ' The explicit ToString gives the same hyphenated Guid format as plain interpolation.
     Dim args As String = $"AuditionApplicant={AuditionApplicant.ToString}"
-    Dim res = Await GetObjectAsync(Of String)("AuditionApplicant/GetAuditionApplicantExperienceAsync", args, UseMaster).ConfigureAwait(False)
-    Return res
+    Return Await GetObjectAsync(Of String)("AuditionApplicant/GetAuditionApplicantExperienceAsync", args, UseMaster).ConfigureAwait(False)
   End Function
 
   Public Async Function GetAuditionApplicantReasonAsync(AuditionApplicant As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerObjectReplyContext(Of String))
     Dim args As String = $"AuditionApplicant={AuditionApplicant.ToString}"
-    Dim res = Await GetObjectAsync(Of String)("AuditionApplicant/GetAuditionApplicantReasonAsync", args, UseMaster).ConfigureAwait(False)
-    Return res
+    Return Await GetObjectAsync(Of String)("AuditionApplicant/GetAuditionApplicantReasonAsync", args, UseMaster).ConfigureAwait(False)
   End Function
 
   Public Async Function GetAuditionApplicantAdditionalInformationXMLAsync(AuditionApplicant As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerObjectReplyContext(Of String))
     Dim args As String = $"AuditionApplicant={AuditionApplicant.ToString}"
-    Dim res = Await GetObjectAsync(Of String)("AuditionApplicant/GetAuditionApplicantAdditionalInformationXMLAsync", args, UseMaster).ConfigureAwait(False)
-    Return res
+    Return Await GetObjectAsync(Of String)("AuditionApplicant/GetAuditionApplicantAdditionalInformationXMLAsync", args, UseMaster).ConfigureAwait(False)
   End Function
 
   Public Async Function GetAuditionApplicantAuditionResultXMLAsync(AuditionApplicant As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerObjectReplyContext(Of String))
     Dim args As String = $"AuditionApplicant={AuditionApplicant.ToString}"
-    Dim res = Await GetObjectAsync(Of String)("AuditionApplicant/GetAuditionApplicantAuditionResultXMLAsync", args, UseMaster).ConfigureAwait(False)
-    Return res
+    Return Await GetObjectAsync(Of String)("AuditionApplicant/GetAuditionApplicantAuditionResultXMLAsync", args, UseMaster).ConfigureAwait(False)
   End Function
 
   Public Async Function UpdateAuditionApplicantAsync(AuditionApplicantModel As AuditionApplicantModel, Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)

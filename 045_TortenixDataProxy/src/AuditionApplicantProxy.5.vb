@@ -35,7 +35,6 @@ Partial Public Class AuditionApplicantProxy
         End If
     End Function
     Public Async Function UpdateAuditionApplicantToSyncAsync(RecordInSync As Boolean, syncAuditionApplicantModel As Models.syncAuditionApplicantModel, Optional UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
-        Dim ReturnValue = Await UpdateAuditionApplicantListToSyncAsync(RecordInSync, New List(Of Models.syncAuditionApplicantModel) From {syncAuditionApplicantModel}, UseMasterDatabase)
-        Return ReturnValue
+        Return Await UpdateAuditionApplicantListToSyncAsync(RecordInSync, New List(Of Models.syncAuditionApplicantModel) From {syncAuditionApplicantModel}, UseMasterDatabase)
     End Function
 End Class

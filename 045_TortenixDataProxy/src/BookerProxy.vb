@@ -228,8 +228,7 @@ inner join tblContact on tblContact.ContactID=Booker", UseMasterDatabase)
     Public Async Function GetBookerToSyncAsync(ByVal LastSyncDateTime As DateTime, ByVal Offset As Integer, ByVal Take As Integer, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncBookerModel))
         Dim oValidateReply = ValidateLocalTable(UseMasterDatabase)
         If oValidateReply.Success = True Then
-            Dim oListReply = Await GetToSyncAsync(Of syncBookerModel)("Booker", oValidateReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return oListReply
+            Return Await GetToSyncAsync(Of syncBookerModel)("Booker", oValidateReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim oErrReply As New ServerLKModelListReplyContext(Of syncBookerModel)
             ' Carries the validation error over into the list reply type.
@@ -241,8 +240,7 @@ inner join tblContact on tblContact.ContactID=Booker", UseMasterDatabase)
     Public Async Function UpdateBookerToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncBookerModel As syncBookerModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         Dim syncBookerModels As New List(Of syncBookerModel)
         syncBookerModels.Add(syncBookerModel)
-        Dim oReply = Await UpdateBookerListToSyncAsync(RecordInSync, syncBookerModels, UseMasterDatabase)
-        Return oReply
+        Return Await UpdateBookerListToSyncAsync(RecordInSync, syncBookerModels, UseMasterDatabase)
     End Function
 
     ''' <summary>

@@ -156,8 +156,7 @@ Public Class CampaignStageProxy
   Public Async Function UpdateCampaignStageToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncCampaignStageModel As syncCampaignStageModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
     Dim syncCampaignStageModels As New List(Of syncCampaignStageModel)
     syncCampaignStageModels.Add(syncCampaignStageModel)
-    Dim lReply = Await UpdateCampaignStageListToSyncAsync(RecordInSync, syncCampaignStageModels, UseMasterDatabase)
-    Return lReply
+    Return Await UpdateCampaignStageListToSyncAsync(RecordInSync, syncCampaignStageModels, UseMasterDatabase)
   End Function
 
   Public Async Function UpdateCampaignStageListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncCampaignStageModels As List(Of syncCampaignStageModel), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)

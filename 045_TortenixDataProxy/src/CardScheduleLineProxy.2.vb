@@ -16,8 +16,7 @@ Partial Public Class CardScheduleLineProxy
         ' ConfigureAwait(False) lets the rest of this method run without the caller's
         ' synchronization context; nothing after the await needs it, as the reply is returned
         ' unchanged.
-        Dim ReturnItem = Await GetListAsync(Of CardScheduleLineModel)("CardScheduleLine/GetCardScheduleLineByCardTransaction1Async", filter, UseMaster).ConfigureAwait(False)
-        Return ReturnItem
+        Return Await GetListAsync(Of CardScheduleLineModel)("CardScheduleLine/GetCardScheduleLineByCardTransaction1Async", filter, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -26,32 +25,27 @@ Partial Public Class CardScheduleLineProxy
     ''' </summary>
     Public Async Function GetCardScheduleLineByCardTransaction2Async(CardTransaction2 As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of CardScheduleLineModel))
         Dim filter = String.Format("CardTransaction2={0}", CardTransaction2)
-        Dim ReturnItem = Await GetListAsync(Of CardScheduleLineModel)("CardScheduleLine/GetCardScheduleLineByCardTransaction2Async", filter, UseMaster).ConfigureAwait(False)
-        Return ReturnItem
+        Return Await GetListAsync(Of CardScheduleLineModel)("CardScheduleLine/GetCardScheduleLineByCardTransaction2Async", filter, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCardScheduleLineByCardTransaction3Async(CardTransaction3 As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of CardScheduleLineModel))
         Dim filter = String.Format("CardTransaction3={0}", CardTransaction3)
-        Dim ReturnItem = Await GetListAsync(Of CardScheduleLineModel)("CardScheduleLine/GetCardScheduleLineByCardTransaction3Async", filter, UseMaster).ConfigureAwait(False)
-        Return ReturnItem
+        Return Await GetListAsync(Of CardScheduleLineModel)("CardScheduleLine/GetCardScheduleLineByCardTransaction3Async", filter, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCardScheduleLineByCardTransaction4Async(CardTransaction4 As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of CardScheduleLineModel))
         Dim filter = String.Format("CardTransaction4={0}", CardTransaction4)
-        Dim ReturnItem = Await GetListAsync(Of CardScheduleLineModel)("CardScheduleLine/GetCardScheduleLineByCardTransaction4Async", filter, UseMaster).ConfigureAwait(False)
-        Return ReturnItem
+        Return Await GetListAsync(Of CardScheduleLineModel)("CardScheduleLine/GetCardScheduleLineByCardTransaction4Async", filter, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCardScheduleLineByCardTransactionNoticeEmailAsync(CardTransactionNoticeEmail As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of CardScheduleLineModel))
         Dim filter = String.Format("CardTransactionNoticeEmail={0}", CardTransactionNoticeEmail)
-        Dim ReturnItem = Await GetListAsync(Of CardScheduleLineModel)("CardScheduleLine/GetCardScheduleLineByCardTransactionNoticeEmailAsync", filter, UseMaster).ConfigureAwait(False)
-        Return ReturnItem
+        Return Await GetListAsync(Of CardScheduleLineModel)("CardScheduleLine/GetCardScheduleLineByCardTransactionNoticeEmailAsync", filter, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetCardScheduleLineByCardTransaction1FailedEmailAsync(CardTransaction1FailedEmail As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of CardScheduleLineModel))
         Dim filter = String.Format("CardTransaction1FailedEmail={0}", CardTransaction1FailedEmail)
-        Dim ReturnItem = Await GetListAsync(Of CardScheduleLineModel)("CardScheduleLine/GetCardScheduleLineByCardTransaction1FailedEmailAsync", filter, UseMaster).ConfigureAwait(False)
-        Return ReturnItem
+        Return Await GetListAsync(Of CardScheduleLineModel)("CardScheduleLine/GetCardScheduleLineByCardTransaction1FailedEmailAsync", filter, UseMaster).ConfigureAwait(False)
     End Function
 
 End Class

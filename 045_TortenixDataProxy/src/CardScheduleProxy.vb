@@ -132,8 +132,7 @@ Public Class CardScheduleProxy
         If UseMasterDatabase Then
             strTableName = String.Concat(strTableName, "Master")
         End If
-        Dim strSQL As String = String.Concat("Select * from ", strTableName, "")
-        Return strSQL
+        Return String.Concat("Select * from ", strTableName, "")
     End Function
 
     'Deals with the webService Calls
@@ -197,8 +196,7 @@ Public Class CardScheduleProxy
     Public Async Function GetCardScheduleToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncCardScheduleModel))
         Dim LocalTable As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If LocalTable.Success Then
-            Dim listContext As ServerLKModelListReplyContext(Of syncCardScheduleModel) = Await GetToSyncAsync(Of syncCardScheduleModel)("CardSchedule", LocalTable.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return listContext
+            Return Await GetToSyncAsync(Of syncCardScheduleModel)("CardSchedule", LocalTable.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim listContext As New ServerLKModelListReplyContext(Of syncCardScheduleModel)
             listContext.SetError(LocalTable.ErrorContext, "")
@@ -208,8 +206,7 @@ Public Class CardScheduleProxy
 
 
     Public Async Function UpdateCardScheduleToSyncAsync(RecordInSync As Boolean, syncCardScheduleModel As syncCardScheduleModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
-        Dim response As ServerReplyContext = Await UpdateCardScheduleListToSyncAsync(RecordInSync, New List(Of syncCardScheduleModel) From {syncCardScheduleModel}, UseMasterDatabase)
-        Return response
+        Return Await UpdateCardScheduleListToSyncAsync(RecordInSync, New List(Of syncCardScheduleModel) From {syncCardScheduleModel}, UseMasterDatabase)
     End Function
 
     Public Async Function UpdateCardScheduleListToSyncAsync(RecordInSync As Boolean, syncCardScheduleModels As List(Of syncCardScheduleModel), Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)

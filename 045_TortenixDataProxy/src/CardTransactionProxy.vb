@@ -212,8 +212,7 @@ Public Class CardTransactionProxy
     Public Async Function GetCardTransactionToSyncAsync(LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncCardTransactionModel))
         Dim SRCValidateLocal = Me.ValidateLocalTable(UseMasterDatabase)
         If SRCValidateLocal.Success Then
-            Dim SRC As ServerLKModelListReplyContext(Of syncCardTransactionModel) = Await MyBase.GetToSyncAsync(Of syncCardTransactionModel)("CardTransaction", SRCValidateLocal.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return SRC
+            Return Await MyBase.GetToSyncAsync(Of syncCardTransactionModel)("CardTransaction", SRCValidateLocal.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim SRC As New ServerLKModelListReplyContext(Of syncCardTransactionModel)
             SRC.SetError(SRCValidateLocal.ErrorContext, "")

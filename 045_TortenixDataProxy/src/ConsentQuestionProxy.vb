@@ -145,8 +145,7 @@ Public Class ConsentQuestionProxy
     Public Async Function GetConsentQuestionToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncConsentQuestionModel))
         Dim LocalTableReply As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If LocalTableReply.Success Then
-            Dim mReply As ServerLKModelListReplyContext(Of syncConsentQuestionModel) = Await GetToSyncAsync(Of syncConsentQuestionModel)("ConsentQuestion", LocalTableReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return mReply
+            Return Await GetToSyncAsync(Of syncConsentQuestionModel)("ConsentQuestion", LocalTableReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim oReply As New ServerLKModelListReplyContext(Of syncConsentQuestionModel)
             oReply.SetError(LocalTableReply.ErrorContext, "")

@@ -490,38 +490,32 @@ left join tblPersona on tblPersona.Persona=tblContactAssociation.Persona", UseMa
         ' Values go into the query string as String.Format writes them: the Boolean as True or
         ' False, numbers as plain digits.
         Dim cmd As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim m As ServerModelListReplyContext(Of ContactAssociationModel) = Await GetListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationListAsync", cmd, UseMaster).ConfigureAwait(False)
-        Return m
+        Return Await GetListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationListAsync", cmd, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetContactAssociationAsync(ContactAssociation As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of ContactAssociationModel))
         Dim cmd As String = String.Format("ContactAssociation={0}", ContactAssociation)
-        Dim m As ServerModelReplyContext(Of ContactAssociationModel) = Await GetAsync(Of ContactAssociationModel)("ContactAssociation", cmd, UseMaster).ConfigureAwait(False)
-        Return m
+        Return Await GetAsync(Of ContactAssociationModel)("ContactAssociation", cmd, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetContactAssociationByJobRoleAsync(JobRole As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ContactAssociationModel))
         Dim cmd As String = String.Format("JobRole={0}", JobRole)
-        Dim m As ServerModelListReplyContext(Of ContactAssociationModel) = Await GetListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationByJobRoleAsync", cmd, UseMaster).ConfigureAwait(False)
-        Return m
+        Return Await GetListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationByJobRoleAsync", cmd, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetContactAssociationByChildContactIDAsync(ChildContactID As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ContactAssociationModel))
         Dim cmd As String = String.Format("ChildContactID={0}", ChildContactID)
-        Dim m As ServerModelListReplyContext(Of ContactAssociationModel) = Await GetListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationByChildContactIDAsync", cmd, UseMaster).ConfigureAwait(False)
-        Return m
+        Return Await GetListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationByChildContactIDAsync", cmd, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetContactAssociationByContactIDAsync(ContactID As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ContactAssociationModel))
         Dim cmd As String = String.Format("ContactID={0}", ContactID)
-        Dim m As ServerModelListReplyContext(Of ContactAssociationModel) = Await GetListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationByContactIDAsync", cmd, UseMaster).ConfigureAwait(False)
-        Return m
+        Return Await GetListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationByContactIDAsync", cmd, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetContactAssociationByPersonaAsync(Persona As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ContactAssociationModel))
         Dim cmd As String = String.Format("Persona={0}", Persona)
-        Dim m As ServerModelListReplyContext(Of ContactAssociationModel) = Await GetListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationByPersonaAsync", cmd, UseMaster).ConfigureAwait(False)
-        Return m
+        Return Await GetListAsync(Of ContactAssociationModel)("ContactAssociation/GetContactAssociationByPersonaAsync", cmd, UseMaster).ConfigureAwait(False)
     End Function
 
 #End Region
@@ -566,8 +560,7 @@ left join tblPersona on tblPersona.Persona=tblContactAssociation.Persona", UseMa
         If rSuccess.Success Then
             ' rSuccess.ReplyObject is True when the local table already existed at the current
             ' version. It is False when this call has just created the table empty.
-            Dim m As ServerLKModelListReplyContext(Of syncContactAssociationModel) = Await GetToSyncAsync(Of syncContactAssociationModel)("ContactAssociation", rSuccess.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return m
+            Return Await GetToSyncAsync(Of syncContactAssociationModel)("ContactAssociation", rSuccess.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim m As New ServerLKModelListReplyContext(Of syncContactAssociationModel)
             m.SetError(rSuccess.ErrorContext, "")

@@ -197,8 +197,7 @@ Public Class ContactConsentProxy
   Public Async Function GetContactConsentToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncContactConsentModel))
     Dim ValidateTable = ValidateLocalTable(UseMasterDatabase)
     If ValidateTable.Success Then
-      Dim Reply = Await GetToSyncAsync(Of syncContactConsentModel)("ContactConsent", ValidateTable.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-      Return Reply
+      Return Await GetToSyncAsync(Of syncContactConsentModel)("ContactConsent", ValidateTable.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
     Else
       Dim reply = New ServerLKModelListReplyContext(Of syncContactConsentModel)()
       reply.SetError(ValidateTable.ErrorContext, "")

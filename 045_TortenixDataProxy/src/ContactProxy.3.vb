@@ -80,8 +80,7 @@ Partial Public Class ContactProxy
         Dim cObjectReply = Me.ValidateLocalTable(UseMasterDatabase)
 
         If cObjectReply.Success Then
-            Dim cResult = Await Me.GetToSyncAsync(Of syncContactModel)("Contact", cObjectReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return cResult
+            Return Await Me.GetToSyncAsync(Of syncContactModel)("Contact", cObjectReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             ' No server call is made when the check fails; the reply carries the check's
             ' ErrorContext with an empty message.

@@ -267,8 +267,7 @@ Partial Public Class ContactProxy
             tableName &= "Master"
         End If
 
-        Dim sSQL As String = "Select * from " & tableName & ""
-        Return sSQL
+        Return "Select * from " & tableName & ""
     End Function
 #End Region
 

@@ -61,7 +61,6 @@ Public Class CustomerAssociationProxy
 	End Function
 	Public Async Function EnsureExistsAsync(ByVal ZendevioID As Guid, CustomerID As Guid) As Task(Of ServerReplyContext)
 		Dim uriCmd As String = String.Format("&ZendevioID={0}&CustomerID={1}", ZendevioID.ToString, CustomerID.ToString)
-		Dim cmd As ServerReplyContext = Await PostAsync("CustomerAssociation/EnsureExistsAsync", uriCmd, True).ConfigureAwait(false)
-		Return cmd
+		Return Await PostAsync("CustomerAssociation/EnsureExistsAsync", uriCmd, True).ConfigureAwait(false)
 	End Function
 End Class

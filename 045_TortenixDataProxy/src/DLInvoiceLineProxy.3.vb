@@ -11,16 +11,14 @@ Partial Public Class DLInvoiceLineProxy
     Public Async Function GetDLInvoiceLineByTransIDAsync(ByVal TransID As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of DLInvoiceLineModel))
         Dim ParameterValues As String = $"TransID={TransID}"
 
-        Dim rs As ServerModelListReplyContext(Of DLInvoiceLineModel) = Await Me.GetListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineByTransIDAsync", ParameterValues, UseMaster).ConfigureAwait(False)
-        Return rs
+        Return Await Me.GetListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineByTransIDAsync", ParameterValues, UseMaster).ConfigureAwait(False)
     End Function
 
     <DebuggerStepThrough()>
     Public Async Function GetDLInvoiceLineByServiceTypeAsync(ByVal ServiceType As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of DLInvoiceLineModel))
         Dim ParameterValues As String = $"ServiceType={ServiceType}"
 
-        Dim rs As ServerModelListReplyContext(Of DLInvoiceLineModel) = Await Me.GetListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineByServiceTypeAsync", ParameterValues, UseMaster).ConfigureAwait(False)
-        Return rs
+        Return Await Me.GetListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineByServiceTypeAsync", ParameterValues, UseMaster).ConfigureAwait(False)
     End Function
 
     <DebuggerStepThrough()>
@@ -28,8 +26,7 @@ Partial Public Class DLInvoiceLineProxy
         ' Source type and ID together form the lookup key, so both go into the query string.
         Dim ParameterValues As String = $"SourceType={SourceType}&SourceID={SourceID}"
 
-        Dim rs As ServerModelListReplyContext(Of DLInvoiceLineModel) = Await Me.GetListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineBySourceTypeSourceIDAsync", ParameterValues, UseMaster).ConfigureAwait(False)
-        Return rs
+        Return Await Me.GetListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineBySourceTypeSourceIDAsync", ParameterValues, UseMaster).ConfigureAwait(False)
     End Function
 
 #End Region
@@ -79,8 +76,7 @@ Partial Public Class DLInvoiceLineProxy
         ' to the sync query.
         Dim rv As ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
         If rv.Success = True Then
-            Dim rs As ServerLKModelListReplyContext(Of syncDLInvoiceLineModel) = Await GetToSyncAsync(Of syncDLInvoiceLineModel)("DLInvoiceLine", rv.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return rs
+            Return Await GetToSyncAsync(Of syncDLInvoiceLineModel)("DLInvoiceLine", rv.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim rep As New ServerLKModelListReplyContext(Of syncDLInvoiceLineModel)
             ' The validation error is carried into the sync reply, so the caller sees why no rows

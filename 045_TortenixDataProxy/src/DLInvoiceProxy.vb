@@ -210,8 +210,7 @@ Public Class DLInvoiceProxy
         ' String.Format renders the Boolean as True or False and the integers in decimal, all in
         ' plain query-string form.
         Dim PostData As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim cmd = Await MyBase.GetListAsync(Of DLInvoiceModel)("DLInvoice/GetDLInvoiceListAsync", PostData, UseMaster).ConfigureAwait(False)
-        Return cmd
+        Return Await MyBase.GetListAsync(Of DLInvoiceModel)("DLInvoice/GetDLInvoiceListAsync", PostData, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -226,8 +225,7 @@ Public Class DLInvoiceProxy
     Public Async Function GetDLInvoiceAsync(ByVal TransID As Guid, ByVal DLInvoiceDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of DLInvoiceModel))
         ' The Guid is formatted with Guid.ToString's default hyphenated form.
         Dim PostData As String = String.Format("TransID={0}&DLInvoiceDependantsMask={1}", TransID, DLInvoiceDependantsMask)
-        Dim cmd = Await MyBase.GetAsync(Of DLInvoiceModel)("DLInvoice", PostData, UseMaster).ConfigureAwait(False)
-        Return cmd
+        Return Await MyBase.GetAsync(Of DLInvoiceModel)("DLInvoice", PostData, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -241,8 +239,7 @@ Public Class DLInvoiceProxy
     ''' <remarks></remarks>
     Public Async Function GetDLInvoiceByAcademicYearAsync(ByVal AcademicYear As Guid, ByVal DLInvoiceDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of DLInvoiceModel))
         Dim PostData As String = String.Format("AcademicYear={0}&DLInvoiceDependantsMask={1}", AcademicYear, DLInvoiceDependantsMask)
-        Dim cmd = Await MyBase.GetListAsync(Of DLInvoiceModel)("DLInvoice/GetDLInvoiceByAcademicYearAsync", PostData, UseMaster).ConfigureAwait(False)
-        Return cmd
+        Return Await MyBase.GetListAsync(Of DLInvoiceModel)("DLInvoice/GetDLInvoiceByAcademicYearAsync", PostData, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -256,8 +253,7 @@ Public Class DLInvoiceProxy
     ''' <remarks></remarks>
     Public Async Function GetDLInvoiceByDebtorAsync(ByVal Debtor As Guid, ByVal DLInvoiceDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of DLInvoiceModel))
         Dim PostData As String = String.Format("Debtor={0}&DLInvoiceDependantsMask={1}", Debtor, DLInvoiceDependantsMask)
-        Dim cmd = Await MyBase.GetListAsync(Of DLInvoiceModel)("DLInvoice/GetDLInvoiceByDebtorAsync", PostData, UseMaster).ConfigureAwait(False)
-        Return cmd
+        Return Await MyBase.GetListAsync(Of DLInvoiceModel)("DLInvoice/GetDLInvoiceByDebtorAsync", PostData, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -318,8 +314,7 @@ Public Class DLInvoiceProxy
         If ValidateReply.Success Then
             ' The validation result is passed on as is, so the flag is False immediately after the
             ' local table has been rebuilt.
-            Dim cmd = Await MyBase.GetToSyncAsync(Of syncDLInvoiceModel)("DLInvoice", ValidateReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return cmd
+            Return Await MyBase.GetToSyncAsync(Of syncDLInvoiceModel)("DLInvoice", ValidateReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             ' A validation failure is returned as an error on an empty sync reply, without calling
             ' the server.
@@ -340,8 +335,7 @@ Public Class DLInvoiceProxy
     Public Async Function UpdateDLInvoiceToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncDLInvoiceModel As syncDLInvoiceModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         ' A single model goes through the list path, so validation, the existence check and the
         ' stamping rules are the same as for a batch.
-        Dim Reply = Await UpdateDLInvoiceListToSyncAsync(RecordInSync, New List(Of syncDLInvoiceModel) From {syncDLInvoiceModel}, UseMasterDatabase)
-        Return Reply
+        Return Await UpdateDLInvoiceListToSyncAsync(RecordInSync, New List(Of syncDLInvoiceModel) From {syncDLInvoiceModel}, UseMasterDatabase)
     End Function
 
     ''' <summary>

@@ -219,8 +219,7 @@ Public Class DLRefundLineProxy
         lstObjects.Add(syncDLRefundLineModel)
         ' The single model is wrapped in a one-item list so that both paths share the same
         ' write logic.
-        Dim cmd As ServerReplyContext = Await UpdateDLRefundLineListToSyncAsync(RecordInSync, lstObjects, UseMasterDatabase)
-        Return cmd
+        Return Await UpdateDLRefundLineListToSyncAsync(RecordInSync, lstObjects, UseMasterDatabase)
     End Function
     'This will update record already written to the database, ready for syncing.
     Public Async Function UpdateDLRefundLineListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncDLRefundLineModels As List(Of syncDLRefundLineModel), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)

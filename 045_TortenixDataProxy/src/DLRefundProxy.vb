@@ -237,8 +237,7 @@ Public Class DLRefundProxy
     Public Async Function GetDLRefundToSyncAsync(LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncDLRefundModel))
         Dim VRC As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If VRC.Success Then
-            Dim SyncModel As ServerLKModelListReplyContext(Of syncDLRefundModel) = Await GetToSyncAsync(Of syncDLRefundModel)("DLRefund", VRC.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return SyncModel
+            Return Await GetToSyncAsync(Of syncDLRefundModel)("DLRefund", VRC.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim SyncModel As New ServerLKModelListReplyContext(Of syncDLRefundModel)
             SyncModel.SetError(VRC.ErrorContext, "")
@@ -247,8 +246,7 @@ Public Class DLRefundProxy
     End Function
     Public Async Function UpdateDLRefundToSyncAsync(RecordInSync As Boolean, syncDLRefundModel As syncDLRefundModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         ' The single-record form delegates to the list version, so both follow the same rules.
-        Dim SRC As ServerReplyContext = Await UpdateDLRefundListToSyncAsync(RecordInSync, New List(Of syncDLRefundModel) From {syncDLRefundModel}, UseMasterDatabase)
-        Return SRC
+        Return Await UpdateDLRefundListToSyncAsync(RecordInSync, New List(Of syncDLRefundModel) From {syncDLRefundModel}, UseMasterDatabase)
     End Function
     ''' <summary>
     ''' Writes each model into the local table one at a time: an existing TransID is updated,

@@ -194,8 +194,7 @@ Public Class DataPointEventProxy
     Public Async Function GetDataPointEventToSyncAsync(ByVal LastSyncDateTime As Date, ByVal Offset As Integer, ByVal Take As Integer, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncDataPointEventModel))
         Dim pvrc = ValidateLocalTable(UseMasterDatabase)
         If pvrc.Success Then
-            Dim sdsrc = Await MyBase.GetToSyncAsync(Of syncDataPointEventModel)("DataPointEvent", pvrc.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return sdsrc
+            Return Await MyBase.GetToSyncAsync(Of syncDataPointEventModel)("DataPointEvent", pvrc.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             ' Returns the validation error in a typed list reply instead of calling the server.
             Dim ModelList As New ServerLKModelListReplyContext(Of syncDataPointEventModel)
@@ -608,8 +607,7 @@ Public Class DataPointEventProxy
     Public Async Function GetDataPointEventAPPToSyncAsync(ByVal LastSyncDateTime As Date, ByVal Offset As Integer, ByVal Take As Integer, ByVal ContactID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncDataPointEventModel))
         Dim pvrc = ValidateLocalTable(UseMasterDatabase)
         If pvrc.Success Then
-            Dim sdsrc = Await MyBase.GetAPPToSyncAsync(Of syncDataPointEventModel)("DataPointEvent", pvrc.ReplyObject, LastSyncDateTime, Offset, Take, ContactID, UseMasterDatabase, Guid.Empty).ConfigureAwait(False)
-            Return sdsrc
+            Return Await MyBase.GetAPPToSyncAsync(Of syncDataPointEventModel)("DataPointEvent", pvrc.ReplyObject, LastSyncDateTime, Offset, Take, ContactID, UseMasterDatabase, Guid.Empty).ConfigureAwait(False)
         Else
             Dim ModelList As New ServerLKModelListReplyContext(Of syncDataPointEventModel)
             ModelList.SetError(pvrc.ErrorContext, "")

@@ -118,18 +118,15 @@ Public Class DataPointProxy : Inherits TortenixBaseProxy
         ' In these query strings a Boolean formats as True or False and a Guid in its hyphenated
         ' form. Offset and Take page through the list.
         Dim qs As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim ReplyContext = Await GetListAsync(Of DataPointModel)("DataPoint/GetDataPointListAsync", qs, UseMaster).ConfigureAwait(False)
-        Return ReplyContext
+        Return Await GetListAsync(Of DataPointModel)("DataPoint/GetDataPointListAsync", qs, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function GetDataPointAsync(DataPoint As Guid, DataPointDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of DataPointModel))
         Dim qs As String = String.Format("DataPoint={0}&DataPointDependantsMask={1}", DataPoint, DataPointDependantsMask)
-        Dim ReplyContext = Await GetAsync(Of DataPointModel)("DataPoint", qs, UseMaster).ConfigureAwait(False)
-        Return ReplyContext
+        Return Await GetAsync(Of DataPointModel)("DataPoint", qs, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function GetDataPointByCampaignAsync(Campaign As Guid, DataPointDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of DataPointModel))
         Dim qs As String = String.Format("Campaign={0}&DataPointDependantsMask={1}", Campaign, DataPointDependantsMask)
-        Dim ReplyContext = Await GetListAsync(Of DataPointModel)("DataPoint/GetDataPointByCampaignAsync", qs, UseMaster).ConfigureAwait(False)
-        Return ReplyContext
+        Return Await GetListAsync(Of DataPointModel)("DataPoint/GetDataPointByCampaignAsync", qs, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function UpdateDataPointAsync(DataPointModel As DataPointModel, Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
         Dim ReplyContext = Await UpdateAsync("DataPoint", DataPointModel, UseMaster).ConfigureAwait(False)

@@ -46,32 +46,27 @@ Partial Public Class DebtorProxy
         ' Booleans format as "True" or "False" in the query string.
         Dim query As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
         ' Offset and Take page the list on the service side.
-        Dim retModel = Await GetListAsync(Of DebtorModel)("Debtor/GetDebtorListAsync", query, UseMaster).ConfigureAwait(False)
-        Return retModel
+        Return Await GetListAsync(Of DebtorModel)("Debtor/GetDebtorListAsync", query, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDebtorAsync(Debtor As Guid, IncludeContact As Boolean, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of DebtorModel))
         Dim query As String = String.Format("Debtor={0}&IncludeContact={1}", Debtor, IncludeContact)
-        Dim retModel = Await GetAsync(Of DebtorModel)("Debtor", query, UseMaster).ConfigureAwait(False)
-        Return retModel
+        Return Await GetAsync(Of DebtorModel)("Debtor", query, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDebtorByDebtorAsync(Debtor As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of DebtorModel))
         Dim query As String = String.Format("Debtor={0}", Debtor)
-        Dim retModel = Await GetListAsync(Of DebtorModel)("Debtor/GetDebtorByDebtorAsync", query, UseMaster).ConfigureAwait(False)
-        Return retModel
+        Return Await GetListAsync(Of DebtorModel)("Debtor/GetDebtorByDebtorAsync", query, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDebtorByContactNameContactIDAsync(ContactName As String, ContactID As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of DebtorModel))
         Dim query As String = String.Format("ContactName={0}&ContactID={1}", Uri.EscapeDataString(If(ContactName, "")), ContactID)
-        Dim retModel = Await GetListAsync(Of DebtorModel)("Debtor/GetDebtorByContactNameContactIDAsync", query, UseMaster).ConfigureAwait(False)
-        Return retModel
+        Return Await GetListAsync(Of DebtorModel)("Debtor/GetDebtorByContactNameContactIDAsync", query, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDebtorByPostCodeAsync(PostCode As String, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of DebtorModel))
         Dim query As String = String.Format("PostCode={0}", Uri.EscapeDataString(If(PostCode, "")))
-        Dim retModel = Await GetListAsync(Of DebtorModel)("Debtor/GetDebtorByPostCodeAsync", query, UseMaster).ConfigureAwait(False)
-        Return retModel
+        Return Await GetListAsync(Of DebtorModel)("Debtor/GetDebtorByPostCodeAsync", query, UseMaster).ConfigureAwait(False)
     End Function
 
 

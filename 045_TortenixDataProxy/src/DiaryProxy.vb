@@ -167,44 +167,37 @@ Public Class DiaryProxy
 #Region "Server Handling"
     Public Async Function GetDiaryListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of DiaryModel))
         Dim args As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim CMD = Await GetListAsync(Of DiaryModel)("Diary/GetDiaryListAsync", args, UseMaster).ConfigureAwait(False)
-        Return CMD
+        Return Await GetListAsync(Of DiaryModel)("Diary/GetDiaryListAsync", args, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDiaryAsync(DiaryID As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of DiaryModel))
         Dim args As String = String.Format("DiaryID={0}", DiaryID)
-        Dim CMD As ServerModelReplyContext(Of DiaryModel) = Await GetAsync(Of DiaryModel)("Diary", args, UseMaster).ConfigureAwait(False)
-        Return CMD
+        Return Await GetAsync(Of DiaryModel)("Diary", args, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDiaryByActivityPlanYearAsync(ActivityPlanYear As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of DiaryModel))
         Dim args As String = String.Format("ActivityPlanYear={0}", ActivityPlanYear)
-        Dim CMD = Await GetListAsync(Of DiaryModel)("Diary/GetDiaryByActivityPlanYearAsync", args, UseMaster).ConfigureAwait(False)
-        Return CMD
+        Return Await GetListAsync(Of DiaryModel)("Diary/GetDiaryByActivityPlanYearAsync", args, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDiaryByOwnerAsync(Owner As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of DiaryModel))
         Dim args As String = String.Format("Owner={0}", Owner)
-        Dim CMD = Await GetListAsync(Of DiaryModel)("Diary/GetDiaryByOwnerAsync", args, UseMaster).ConfigureAwait(False)
-        Return CMD
+        Return Await GetListAsync(Of DiaryModel)("Diary/GetDiaryByOwnerAsync", args, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDiaryByRegisterKeyAsync(RegisterKey As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of DiaryModel))
         Dim args As String = String.Format("RegisterKey={0}", RegisterKey)
-        Dim CMD = Await GetListAsync(Of DiaryModel)("Diary/GetDiaryByRegisterKeyAsync", args, UseMaster).ConfigureAwait(False)
-        Return CMD
+        Return Await GetListAsync(Of DiaryModel)("Diary/GetDiaryByRegisterKeyAsync", args, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDiaryByTaskResultAsync(TaskResult As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of DiaryModel))
         Dim args As String = String.Format("TaskResult={0}", TaskResult)
-        Dim CMD = Await GetListAsync(Of DiaryModel)("Diary/GetDiaryByTaskResultAsync", args, UseMaster).ConfigureAwait(False)
-        Return CMD
+        Return Await GetListAsync(Of DiaryModel)("Diary/GetDiaryByTaskResultAsync", args, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetDiaryByVenueRoomAsync(VenueRoom As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of DiaryModel))
         Dim args As String = String.Format("VenueRoom={0}", VenueRoom)
-        Dim CMD = Await GetListAsync(Of DiaryModel)("Diary/GetDiaryByVenueRoomAsync", args, UseMaster).ConfigureAwait(False)
-        Return CMD
+        Return Await GetListAsync(Of DiaryModel)("Diary/GetDiaryByVenueRoomAsync", args, UseMaster).ConfigureAwait(False)
     End Function
 
 

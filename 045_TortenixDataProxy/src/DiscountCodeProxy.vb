@@ -220,8 +220,7 @@ Public Class DiscountCodeProxy
             TableName &= "Master"
         End If
 
-        Dim Query = $"Select * from {TableName}"
-        Return query
+        Return $"Select * from {TableName}"
     End Function
 
     ''' <summary>

@@ -184,28 +184,23 @@ Public Class EventDelegateExtraProxy
     Public Async Function GetEventDelegateExtraListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of EventDelegateExtraModel))
         ' Offset and Take page the server list. The Boolean is written as "True" or "False".
         Dim mQueryString = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim mReply = Await GetListAsync(Of EventDelegateExtraModel)("EventDelegateExtra/GetEventDelegateExtraListAsync", mQueryString, UseMaster).ConfigureAwait(False)
-        Return mReply
+        Return Await GetListAsync(Of EventDelegateExtraModel)("EventDelegateExtra/GetEventDelegateExtraListAsync", mQueryString, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function GetEventDelegateExtraAsync(EventDelegateExtra As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of EventDelegateExtraModel))
         Dim mQueryString = String.Format("EventDelegateExtra={0}", EventDelegateExtra)
-        Dim mReply = Await GetAsync(Of EventDelegateExtraModel)("EventDelegateExtra", mQueryString, UseMaster).ConfigureAwait(False)
-        Return mReply
+        Return Await GetAsync(Of EventDelegateExtraModel)("EventDelegateExtra", mQueryString, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function GetEventDelegateExtraByEventDelegateAsync(EventDelegate As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of EventDelegateExtraModel))
         Dim mQueryString = String.Format("EventDelegate={0}", EventDelegate)
-        Dim mReply = Await GetListAsync(Of EventDelegateExtraModel)("EventDelegateExtra/GetEventDelegateExtraByEventDelegateAsync", mQueryString, UseMaster).ConfigureAwait(False)
-        Return mReply
+        Return Await GetListAsync(Of EventDelegateExtraModel)("EventDelegateExtra/GetEventDelegateExtraByEventDelegateAsync", mQueryString, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function GetEventDelegateExtraByVATCodeAsync(VATCode As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of EventDelegateExtraModel))
         Dim mQueryString = String.Format("VATCode={0}", VATCode)
-        Dim mReply = Await GetListAsync(Of EventDelegateExtraModel)("EventDelegateExtra/GetEventDelegateExtraByVATCodeAsync", mQueryString, UseMaster).ConfigureAwait(False)
-        Return mReply
+        Return Await GetListAsync(Of EventDelegateExtraModel)("EventDelegateExtra/GetEventDelegateExtraByVATCodeAsync", mQueryString, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function GetEventDelegateExtraByEventExtraAsync(EventExtra As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of EventDelegateExtraModel))
         Dim mQueryString = String.Format("EventExtra={0}", EventExtra)
-        Dim mReply = Await GetListAsync(Of EventDelegateExtraModel)("EventDelegateExtra/GetEventDelegateExtraByEventExtraAsync", mQueryString, UseMaster).ConfigureAwait(False)
-        Return mReply
+        Return Await GetListAsync(Of EventDelegateExtraModel)("EventDelegateExtra/GetEventDelegateExtraByEventExtraAsync", mQueryString, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateEventDelegateExtraAsync(EventDelegateExtraModel As EventDelegateExtraModel, Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
@@ -252,8 +247,7 @@ Public Class EventDelegateExtraProxy
         Else
             ' The flag from ValidateLocalTable (False when the table was just rebuilt) is passed
             ' to GetToSyncAsync together with the paging values.
-            Dim mReply = Await GetToSyncAsync(Of syncEventDelegateExtraModel)("EventDelegateExtra", mValidateTableReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return mReply
+            Return Await GetToSyncAsync(Of syncEventDelegateExtraModel)("EventDelegateExtra", mValidateTableReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         End If
     End Function
 
@@ -264,8 +258,7 @@ Public Class EventDelegateExtraProxy
     Public Async Function UpdateEventDelegateExtraToSyncAsync(RecordInSync As Boolean, syncEventDelegateExtraModel As syncEventDelegateExtraModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         Dim mModels = New List(Of syncEventDelegateExtraModel)
         mModels.Add(syncEventDelegateExtraModel)
-        Dim mReply = Await UpdateEventDelegateExtraListToSyncAsync(RecordInSync, mModels, UseMasterDatabase)
-        Return mReply
+        Return Await UpdateEventDelegateExtraListToSyncAsync(RecordInSync, mModels, UseMasterDatabase)
     End Function
     ''' <summary>
     ''' Writes server or local records into the local table. Each item is inserted, or updated when

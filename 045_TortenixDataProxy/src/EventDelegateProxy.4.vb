@@ -11,8 +11,7 @@ Partial Public Class EventDelegateProxy
         ' characters.
         Dim criteria As String = String.Format("LeaveReason={0}", LeaveReason)
         ' ConfigureAwait(False) lets the rest of the method run off the caller's context.
-        Dim reply As ServerModelListReplyContext(Of EventDelegateModel) = Await GetListAsync(Of EventDelegateModel)("EventDelegate/GetEventDelegateByLeaveReasonAsync", criteria, UseMaster).ConfigureAwait(False)
-        Return reply
+        Return Await GetListAsync(Of EventDelegateModel)("EventDelegate/GetEventDelegateByLeaveReasonAsync", criteria, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetEventDelegateAdditionalInformationXMLAsync(ByVal EventDelegate As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerObjectReplyContext(Of String))

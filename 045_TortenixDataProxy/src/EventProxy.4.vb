@@ -39,8 +39,7 @@ Partial Public Class EventProxy
         ' on to GetToSyncAsync rather than used only as a gate.
         Dim LocalTableValid As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If LocalTableValid.Success Then
-            Dim ServerReply As ServerLKModelListReplyContext(Of syncEventModel) = Await GetToSyncAsync(Of syncEventModel)("Event", LocalTableValid.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return ServerReply
+            Return Await GetToSyncAsync(Of syncEventModel)("Event", LocalTableValid.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             ' When validation fails, no server call is made. The caller gets an empty reply
             ' carrying the validation error.
@@ -52,8 +51,7 @@ Partial Public Class EventProxy
 
     Public Async Function UpdateEventToSyncAsync(RecordInSync As Boolean, syncEventModel As syncEventModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         ' A single record is wrapped in a one-element list so it goes through the list update.
-        Dim ServerReply As ServerReplyContext = Await UpdateEventListToSyncAsync(RecordInSync, New List(Of syncEventModel) From {syncEventModel}, UseMasterDatabase)
-        Return ServerReply
+        Return Await UpdateEventListToSyncAsync(RecordInSync, New List(Of syncEventModel) From {syncEventModel}, UseMasterDatabase)
     End Function
 
 End Class

@@ -33,8 +33,7 @@ Partial Public Class ExamSessionApplicantProxy
     Public Async Function GetExamSessionApplicantToSyncAsync(ByVal LastSyncDateTime As DateTime, Offset as Integer, Take As Integer, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncExamSessionApplicantModel))
         Dim connectionresult = ValidateLocalTable(UseMasterDatabase)
         If connectionresult.Success Then
-            Dim result = Await GetToSyncAsync(Of syncExamSessionApplicantModel)("ExamSessionApplicant", connectionresult.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return result
+            Return Await GetToSyncAsync(Of syncExamSessionApplicantModel)("ExamSessionApplicant", connectionresult.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim result As New ServerLKModelListReplyContext(Of syncExamSessionApplicantModel)()
             ' The reply carries the connection validation error, so callers see why no rows were
@@ -46,8 +45,7 @@ Partial Public Class ExamSessionApplicantProxy
 
     Public Async Function UpdateExamSessionApplicantToSyncAsync(ByVal RecordInSync As Boolean, syncExamSessionApplicantModel As syncExamSessionApplicantModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         ' A single record goes through the list overload as a one-item list.
-        Dim result = Await UpdateExamSessionApplicantListToSyncAsync(RecordInSync, New List(Of syncExamSessionApplicantModel) From {syncExamSessionApplicantModel}, UseMasterDatabase)
-        Return result
+        Return Await UpdateExamSessionApplicantListToSyncAsync(RecordInSync, New List(Of syncExamSessionApplicantModel) From {syncExamSessionApplicantModel}, UseMasterDatabase)
     End Function
 
 #End Region

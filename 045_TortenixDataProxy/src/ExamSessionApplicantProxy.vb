@@ -440,16 +440,14 @@ left join tblDLInvoice on tblDLInvoice.TransID=tblExamSessionApplicant.InvoiceTr
         Dim Filter As String = String.Format("SignedInContactID={0}&Debtor={1}", SignedInContactID, Debtor)
         ' ConfigureAwait(False) lets the continuation run without the caller's synchronization
         ' context, so a caller that blocks on the task does not deadlock.
-        Dim getItem As ServerModelListReplyContext(Of ExamSessionApplicant_SelectByContactModel) = Await GetListAsync(Of ExamSessionApplicant_SelectByContactModel)("ExamSessionApplicant/SelectByContactAsync", Filter, UseMaster).ConfigureAwait(False)
-        Return getItem
+        Return Await GetListAsync(Of ExamSessionApplicant_SelectByContactModel)("ExamSessionApplicant/SelectByContactAsync", Filter, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetExamSessionApplicantListAsync(ByVal IncludeArchive As Boolean, ByVal Offset As Integer, ByVal Take As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ExamSessionApplicantModel))
         ' A Boolean formats as True or False. For example, False, 100 and 50 give
         ' "IncludeArchive=False&Offset=100&Take=50".
         Dim Filter As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim getItem As ServerModelListReplyContext(Of ExamSessionApplicantModel) = Await GetListAsync(Of ExamSessionApplicantModel)("ExamSessionApplicant/GetExamSessionApplicantListAsync", Filter, UseMaster).ConfigureAwait(False)
-        Return getItem
+        Return Await GetListAsync(Of ExamSessionApplicantModel)("ExamSessionApplicant/GetExamSessionApplicantListAsync", Filter, UseMaster).ConfigureAwait(False)
     End Function
 
 End Class

@@ -19,26 +19,22 @@ Public Class ExamSessionSubjectProxy
         ' "IncludeArchive=True&Offset=20&Take=10".
         Dim Parameters = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
         ' ConfigureAwait(False) means the rest may run off the caller's context.
-        Dim result = Await GetListAsync(Of ExamSessionSubjectModel)("ExamSessionSubject/GetExamSessionSubjectListAsync", Parameters, UseMaster).ConfigureAwait(False)
-        Return result
+        Return Await GetListAsync(Of ExamSessionSubjectModel)("ExamSessionSubject/GetExamSessionSubjectListAsync", Parameters, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetExamSessionSubjectAsync(ExamSessionSubject As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of ExamSessionSubjectModel))
         Dim Parameters = String.Format("ExamSessionSubject={0}", ExamSessionSubject)
-        Dim result = Await GetAsync(Of ExamSessionSubjectModel)("ExamSessionSubject", Parameters, UseMaster).ConfigureAwait(False)
-        Return result
+        Return Await GetAsync(Of ExamSessionSubjectModel)("ExamSessionSubject", Parameters, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetExamSessionSubjectByExamSessionAsync(ExamSession As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ExamSessionSubjectModel))
         Dim Parameters = String.Format("ExamSession={0}", ExamSession)
-        Dim result = Await GetListAsync(Of ExamSessionSubjectModel)("ExamSessionSubject/GetExamSessionSubjectByExamSessionAsync", Parameters, UseMaster).ConfigureAwait(False)
-        Return result
+        Return Await GetListAsync(Of ExamSessionSubjectModel)("ExamSessionSubject/GetExamSessionSubjectByExamSessionAsync", Parameters, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetExamSessionSubjectBySubjectAsync(Subject As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ExamSessionSubjectModel))
         Dim Parameters = String.Format("Subject={0}", Subject)
-        Dim result = Await GetListAsync(Of ExamSessionSubjectModel)("ExamSessionSubject/GetExamSessionSubjectBySubjectAsync", Parameters, UseMaster).ConfigureAwait(False)
-        Return result
+        Return Await GetListAsync(Of ExamSessionSubjectModel)("ExamSessionSubject/GetExamSessionSubjectBySubjectAsync", Parameters, UseMaster).ConfigureAwait(False)
     End Function
     'Get
 

@@ -24,27 +24,23 @@ Public Class ExamSessionTimeSlotProxy
         Dim Parameters As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
         ' ConfigureAwait(False) keeps the continuation off the caller's synchronization
         ' context.
-        Dim ReplyContext As ServerModelListReplyContext(Of ExamSessionTimeSlotModel) = Await GetListAsync(Of ExamSessionTimeSlotModel)("ExamSessionTimeSlot/GetExamSessionTimeSlotListAsync", Parameters, UseMaster).ConfigureAwait(False)
-        Return ReplyContext
+        Return Await GetListAsync(Of ExamSessionTimeSlotModel)("ExamSessionTimeSlot/GetExamSessionTimeSlotListAsync", Parameters, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetExamSessionTimeSlotAsync(ExamSessionTimeSlot As System.Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of ExamSessionTimeSlotModel))
         ' A Guid interpolates in its hyphenated 36-character form.
         Dim Parameters As String = $"ExamSessionTimeSlot={ExamSessionTimeSlot}"
-        Dim ReplyContext As ServerModelReplyContext(Of ExamSessionTimeSlotModel) = Await GetAsync(Of ExamSessionTimeSlotModel)("ExamSessionTimeSlot", Parameters, UseMaster).ConfigureAwait(False)
-        Return ReplyContext
+        Return Await GetAsync(Of ExamSessionTimeSlotModel)("ExamSessionTimeSlot", Parameters, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetExamSessionTimeSlotByExamSessionAsync(ExamSession As System.Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ExamSessionTimeSlotModel))
         Dim Parameters As String = $"ExamSession={ExamSession}"
-        Dim ReplyContext As ServerModelListReplyContext(Of ExamSessionTimeSlotModel) = Await GetListAsync(Of ExamSessionTimeSlotModel)("ExamSessionTimeSlot/GetExamSessionTimeSlotByExamSessionAsync", Parameters, UseMaster).ConfigureAwait(False)
-        Return ReplyContext
+        Return Await GetListAsync(Of ExamSessionTimeSlotModel)("ExamSessionTimeSlot/GetExamSessionTimeSlotByExamSessionAsync", Parameters, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetExamSessionTimeSlotByExamSessionApplicantAsync(ExamSessionApplicant As System.Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ExamSessionTimeSlotModel))
         Dim Parameters As String = $"ExamSessionApplicant={ExamSessionApplicant}"
-        Dim ReplyContext As ServerModelListReplyContext(Of ExamSessionTimeSlotModel) = Await GetListAsync(Of ExamSessionTimeSlotModel)("ExamSessionTimeSlot/GetExamSessionTimeSlotByExamSessionApplicantAsync", Parameters, UseMaster).ConfigureAwait(False)
-        Return ReplyContext
+        Return Await GetListAsync(Of ExamSessionTimeSlotModel)("ExamSessionTimeSlot/GetExamSessionTimeSlotByExamSessionApplicantAsync", Parameters, UseMaster).ConfigureAwait(False)
     End Function
 
 

@@ -122,14 +122,12 @@ Public Class FacultyProxy
 
   Public Async Function GetFacultyListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of FacultyModel))
     Dim Paramaters As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-    Dim _listReply As ServerModelListReplyContext(Of FacultyModel) = Await GetListAsync(Of FacultyModel)("Faculty/GetFacultyListAsync", Paramaters, UseMaster).ConfigureAwait(False)
-    Return _listReply
+    Return Await GetListAsync(Of FacultyModel)("Faculty/GetFacultyListAsync", Paramaters, UseMaster).ConfigureAwait(False)
   End Function
 
   Public Async Function GetFacultyAsync(Faculty As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of FacultyModel))
     Dim Paramaters As String = $"Faculty={Faculty}"
-    Dim _facultyReply As ServerModelReplyContext(Of FacultyModel) = Await GetAsync(Of FacultyModel)("Faculty", Paramaters, UseMaster).ConfigureAwait(False)
-    Return _facultyReply
+    Return Await GetAsync(Of FacultyModel)("Faculty", Paramaters, UseMaster).ConfigureAwait(False)
   End Function
 
   Public Async Function UpdateFacultyAsync(FacultyModel As FacultyModel, Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
@@ -152,15 +150,13 @@ Public Class FacultyProxy
       Return _localCDReply
     End If
     '------------------------------------------------------------------------------------------------------------------------
-    Dim _getFacultyToSyncReply As ServerLKModelListReplyContext(Of syncFacultyModel) = Await GetToSyncAsync(Of syncFacultyModel)("Faculty", _validateReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-    Return _getFacultyToSyncReply
+    Return Await GetToSyncAsync(Of syncFacultyModel)("Faculty", _validateReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
   End Function
 
   Public Async Function UpdateFacultyToSyncAsync(RecordInSync As Boolean, syncFacultyModel As syncFacultyModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
     ' A single record is wrapped in a one-item list so both paths share the same insert/update
     ' logic.
-    Dim _updateSyncCDReply As ServerReplyContext = Await UpdateFacultyListToSyncAsync(RecordInSync, New List(Of syncFacultyModel) From {syncFacultyModel}, UseMasterDatabase)
-    Return _updateSyncCDReply
+    Return Await UpdateFacultyListToSyncAsync(RecordInSync, New List(Of syncFacultyModel) From {syncFacultyModel}, UseMasterDatabase)
   End Function
 
   ''' <summary>

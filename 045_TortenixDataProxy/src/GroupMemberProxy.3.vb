@@ -42,8 +42,7 @@ Partial Public Class GroupMemberProxy
     Public Async Function GetGroupMemberToSyncAsync(ByVal LastSyncDateTime As DateTime, ByVal Offset As Integer, ByVal Take As Integer, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncGroupMemberModel))
         Dim validateResult = ValidateLocalTable(UseMasterDatabase)
         If validateResult.Success Then
-            Dim result = Await GetToSyncAsync(Of syncGroupMemberModel)("GroupMember", validateResult.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return result
+            Return Await GetToSyncAsync(Of syncGroupMemberModel)("GroupMember", validateResult.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             ' A failed table validation is returned as an error reply of the sync type, and the
             ' server is not queried.
@@ -54,8 +53,7 @@ Partial Public Class GroupMemberProxy
     End Function
     Public Async Function UpdateGroupMemberToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncGroupMemberModel As syncGroupMemberModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         ' A single record is wrapped in a one-item list so it follows the list sync path.
-        Dim result = Await UpdateGroupMemberListToSyncAsync(RecordInSync, New List(Of syncGroupMemberModel) From {syncGroupMemberModel}, UseMasterDatabase)
-        Return result
+        Return Await UpdateGroupMemberListToSyncAsync(RecordInSync, New List(Of syncGroupMemberModel) From {syncGroupMemberModel}, UseMasterDatabase)
     End Function
 
 End Class

@@ -146,14 +146,12 @@ Public Class IssueClassificationProxy
     Public Async Function GetIssueClassificationListAsync(ByVal IncludeArchive As Boolean, ByVal Offset As Integer, ByVal Take As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of IssueClassificationModel))
 
         Dim cmd As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim reply As ServerModelListReplyContext(Of IssueClassificationModel) = Await GetListAsync(Of IssueClassificationModel)("IssueClassification/GetIssueClassificationListAsync", cmd, UseMaster).ConfigureAwait(False)
-        Return reply
+        Return Await GetListAsync(Of IssueClassificationModel)("IssueClassification/GetIssueClassificationListAsync", cmd, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetIssueClassificationAsync(ByVal IssueClassification As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of IssueClassificationModel))
         Dim cmd As String = $"IssueClassification={IssueClassification}"
-        Dim reply As ServerModelReplyContext(Of IssueClassificationModel) = Await GetAsync(Of IssueClassificationModel)("IssueClassification", cmd, UseMaster).ConfigureAwait(False)
-        Return reply
+        Return Await GetAsync(Of IssueClassificationModel)("IssueClassification", cmd, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateIssueClassificationAsync(ByVal IssueClassificationModel As IssueClassificationModel, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerReplyContext)
@@ -195,8 +193,7 @@ Public Class IssueClassificationProxy
 
         ' A single record goes through the list version, so both paths share the same insert and
         ' update rules.
-        Dim reply As ServerReplyContext = Await UpdateIssueClassificationListToSyncAsync(RecordInSync, New List(Of syncIssueClassificationModel) From {syncIssueClassificationModel}, UseMasterDatabase)
-        Return reply
+        Return Await UpdateIssueClassificationListToSyncAsync(RecordInSync, New List(Of syncIssueClassificationModel) From {syncIssueClassificationModel}, UseMasterDatabase)
 
     End Function
 

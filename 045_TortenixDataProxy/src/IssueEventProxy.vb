@@ -207,8 +207,7 @@ Public Class IssueEventProxy
     ' flag.
     Dim ValidateReply As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
     If ValidateReply.Success Then
-      Dim ReplyContext As ServerLKModelListReplyContext(Of syncIssueEventModel) = Await GetToSyncAsync(Of syncIssueEventModel)("IssueEvent", ValidateReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase, CustomerID).ConfigureAwait(False)
-      Return ReplyContext
+      Return Await GetToSyncAsync(Of syncIssueEventModel)("IssueEvent", ValidateReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase, CustomerID).ConfigureAwait(False)
     Else
       Dim FunctionReturnValue As New ServerLKModelListReplyContext(Of syncIssueEventModel)
       FunctionReturnValue.SetError(ValidateReply.ErrorContext, "")

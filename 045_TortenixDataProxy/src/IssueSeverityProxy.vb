@@ -103,15 +103,13 @@ Public Class IssueSeverityProxy
     Public Async Function GetIssueSeverityListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of IssueSeverityModel))
         Dim Args As String = ""
         Args = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim rVal As ServerModelListReplyContext(Of IssueSeverityModel) = Await MyBase.GetListAsync(Of IssueSeverityModel)("IssueSeverity/GetIssueSeverityListAsync", Args, UseMaster).ConfigureAwait(False)
-        Return rVal
+        Return Await MyBase.GetListAsync(Of IssueSeverityModel)("IssueSeverity/GetIssueSeverityListAsync", Args, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetIssueSeverityAsync(IssueSeverity As System.Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of IssueSeverityModel))
         Dim Args As String = ""
         Args = String.Format("IssueSeverity={0}", IssueSeverity)
-        Dim rVal As ServerModelReplyContext(Of IssueSeverityModel) = Await MyBase.GetAsync(Of IssueSeverityModel)("IssueSeverity", Args, UseMaster).ConfigureAwait(False)
-        Return rVal
+        Return Await MyBase.GetAsync(Of IssueSeverityModel)("IssueSeverity", Args, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateIssueSeverityAsync(IssueSeverityModel As IssueSeverityModel, Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)

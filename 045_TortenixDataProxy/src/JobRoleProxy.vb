@@ -106,8 +106,7 @@ Public Class JobRoleProxy
   Public Function LookupSQL(Optional UseMasterDatabase As Boolean = False) As String
     Dim TableName As String = "tblJobRole"
     If UseMasterDatabase Then TableName &= "Master"
-    Dim Result As String = "Select * from " & TableName & ""
-    Return Result
+    Return "Select * from " & TableName & ""
   End Function
 
 
@@ -115,14 +114,12 @@ Public Class JobRoleProxy
     ' Booleans format as True/False in the query string. Offset and Take page through the server
     ' list unchanged.
     Dim commandText As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-    Dim Result = Await GetListAsync(Of JobRoleModel)("JobRole/GetJobRoleListAsync", commandText, UseMaster).ConfigureAwait(False)
-    Return Result
+    Return Await GetListAsync(Of JobRoleModel)("JobRole/GetJobRoleListAsync", commandText, UseMaster).ConfigureAwait(False)
   End Function
 
   Public Async Function GetJobRoleAsync(ByVal JobRole As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of JobRoleModel))
     Dim commandText As String = String.Format("JobRole={0}", JobRole)
-    Dim Result = Await GetAsync(Of JobRoleModel)("JobRole", commandText, UseMaster).ConfigureAwait(False)
-    Return Result
+    Return Await GetAsync(Of JobRoleModel)("JobRole", commandText, UseMaster).ConfigureAwait(False)
   End Function
 
   Public Async Function UpdateJobRoleAsync(ByVal JobRoleModel As JobRoleModel, Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
@@ -138,8 +135,7 @@ Public Class JobRoleProxy
     If ValidateResult.Success Then
       ' Passes on whether the local table survived validation, so the sync call can tell a table
       ' that was just rebuilt empty.
-      Dim Result = Await GetToSyncAsync(Of syncJobRoleModel)("JobRole", ValidateResult.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-      Return Result
+      Return Await GetToSyncAsync(Of syncJobRoleModel)("JobRole", ValidateResult.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
     Else
       Dim Result As New ServerLKModelListReplyContext(Of syncJobRoleModel)
       Result.SetError(ValidateResult.ErrorContext, "")
@@ -149,8 +145,7 @@ Public Class JobRoleProxy
 
   Public Async Function UpdateJobRoleToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncJobRoleModel As syncJobRoleModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
     ' Wraps the single model in a list so one code path handles both cases.
-    Dim Result = Await UpdateJobRoleListToSyncAsync(RecordInSync, New List(Of syncJobRoleModel) From {syncJobRoleModel}, UseMasterDatabase)
-    Return Result
+    Return Await UpdateJobRoleListToSyncAsync(RecordInSync, New List(Of syncJobRoleModel) From {syncJobRoleModel}, UseMasterDatabase)
   End Function
 
   Public Async Function UpdateJobRoleListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncJobRoleModels As List(Of syncJobRoleModel), Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)

@@ -109,8 +109,7 @@ Public Class LearningMethodProxy
     ''' <returns>Returns a ListReplyContext of LearningMethodModel.</returns>
     Public Async Function GetLearningMethodListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of LearningMethodModel))
         Dim args As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim rc As ServerModelListReplyContext(Of LearningMethodModel) = Await GetListAsync(Of LearningMethodModel)("LearningMethod/GetLearningMethodListAsync", args, UseMaster).ConfigureAwait(False)
-        Return rc
+        Return Await GetListAsync(Of LearningMethodModel)("LearningMethod/GetLearningMethodListAsync", args, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>Retrieves a learningmethodmodel from the database</summary>
@@ -119,8 +118,7 @@ Public Class LearningMethodProxy
     ''' <returns>Returns a ServerModelReplyContext(Of LearningMethodModel).</returns>
     Public Async Function GetLearningMethodAsync(LearningMethod As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of LearningMethodModel))
         Dim Args As String = $"LearningMethod={LearningMethod}"
-        Dim rc As ServerModelReplyContext(Of LearningMethodModel) = Await GetAsync(Of LearningMethodModel)("LearningMethod", Args, UseMaster).ConfigureAwait(False)
-        Return rc
+        Return Await GetAsync(Of LearningMethodModel)("LearningMethod", Args, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>Updates the learningmethod in the database.</summary>

@@ -93,13 +93,11 @@ Public Class LedgerCodeProxy
 #Region "Server data reader functions"
     Public Async Function GetLedgerCodeListAsync(ByVal IncludeArchive As Boolean, ByVal Offset As Int32, ByVal Take As Int32, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of LedgerCodeModel))
         Dim parameters As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim Results As ServerModelListReplyContext(Of LedgerCodeModel) = Await GetListAsync(Of LedgerCodeModel)("LedgerCode/GetLedgerCodeListAsync", parameters, UseMaster).ConfigureAwait(False)
-        Return Results
+        Return Await GetListAsync(Of LedgerCodeModel)("LedgerCode/GetLedgerCodeListAsync", parameters, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function GetLedgerCodeAsync(ByVal LedgerCode As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of LedgerCodeModel))
         Dim parameters As String = $"LedgerCode={LedgerCode}"
-        Dim Results As ServerModelReplyContext(Of LedgerCodeModel) = Await GetAsync(Of LedgerCodeModel)("LedgerCode", parameters, UseMaster).ConfigureAwait(False)
-        Return Results
+        Return Await GetAsync(Of LedgerCodeModel)("LedgerCode", parameters, UseMaster).ConfigureAwait(False)
     End Function
     Public Async Function UpdateLedgerCodeAsync(ByVal LedgerCodeModel As LedgerCodeModel, Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
         Dim Results As ServerReplyContext = Await UpdateAsync(Of LedgerCodeModel)("LedgerCode", LedgerCodeModel, UseMaster).ConfigureAwait(False)
@@ -114,13 +112,11 @@ Public Class LedgerCodeProxy
             ErrorReplyContext.SetError(ValidateLocalTableReply.ErrorContext, "")
             Return ErrorReplyContext
         End If
-        Dim result As ServerLKModelListReplyContext(Of syncLedgerCodeModel) = Await GetToSyncAsync(Of syncLedgerCodeModel)("LedgerCode", ValidateLocalTableReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-        Return result
+        Return Await GetToSyncAsync(Of syncLedgerCodeModel)("LedgerCode", ValidateLocalTableReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateLedgerCodeToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncLedgerCodeModel As syncLedgerCodeModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
-        Dim Results As ServerReplyContext = Await UpdateLedgerCodeListToSyncAsync(RecordInSync, New List(Of syncLedgerCodeModel) From {syncLedgerCodeModel}, UseMasterDatabase)
-        Return Results
+        Return Await UpdateLedgerCodeListToSyncAsync(RecordInSync, New List(Of syncLedgerCodeModel) From {syncLedgerCodeModel}, UseMasterDatabase)
     End Function
     Public Async Function UpdateLedgerCodeListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncLedgerCodeModels As List(Of syncLedgerCodeModel), Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         Dim ValidateLocalTableReply As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)

@@ -160,29 +160,25 @@ Public Class MarketingListItemProxy
         ' The values are sent as query-string parameters, using the default Boolean and Integer
         ' text.
         Parameters = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim rtn As ServerModelListReplyContext(Of MarketingListItemModel) = Await Me.GetListAsync(Of MarketingListItemModel)("MarketingListItem/GetMarketingListItemListAsync", Parameters, UseMaster).ConfigureAwait(False)
-        Return rtn
+        Return Await Me.GetListAsync(Of MarketingListItemModel)("MarketingListItem/GetMarketingListItemListAsync", Parameters, UseMaster).ConfigureAwait(False)
     End Function 
     
     Public Async Function GetMarketingListItemAsync(ByVal MarketingListItem As System.Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of MarketingListItemModel))
         Dim Parameters As String = ""
         Parameters = $"MarketingListItem={MarketingListItem}"
-        Dim rtn As ServerModelReplyContext(Of MarketingListItemModel) = Await Me.GetAsync(Of MarketingListItemModel)("MarketingListItem", Parameters, UseMaster).ConfigureAwait(False)
-        Return rtn
+        Return Await Me.GetAsync(Of MarketingListItemModel)("MarketingListItem", Parameters, UseMaster).ConfigureAwait(False)
     End Function 
     
     Public Async Function GetMarketingListItemByContactIDAsync(ByVal ContactID As System.Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of MarketingListItemModel))
         Dim Parameters As String = ""
         Parameters = $"ContactID={ContactID}"
-        Dim rtn As ServerModelListReplyContext(Of MarketingListItemModel) = Await Me.GetListAsync(Of MarketingListItemModel)("MarketingListItem/GetMarketingListItemByContactIDAsync", Parameters, UseMaster).ConfigureAwait(False)
-        Return rtn
+        Return Await Me.GetListAsync(Of MarketingListItemModel)("MarketingListItem/GetMarketingListItemByContactIDAsync", Parameters, UseMaster).ConfigureAwait(False)
     End Function 
     
     Public Async Function GetMarketingListItemByMarketingListAsync(ByVal MarketingList As System.Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of MarketingListItemModel))
         Dim Parameters As String = ""
         Parameters = $"MarketingList={MarketingList}"
-        Dim rtn As ServerModelListReplyContext(Of MarketingListItemModel) = Await Me.GetListAsync(Of MarketingListItemModel)("MarketingListItem/GetMarketingListItemByMarketingListAsync", Parameters, UseMaster).ConfigureAwait(False)
-        Return rtn
+        Return Await Me.GetListAsync(Of MarketingListItemModel)("MarketingListItem/GetMarketingListItemByMarketingListAsync", Parameters, UseMaster).ConfigureAwait(False)
     End Function 
     
     ''' <summary>
@@ -211,8 +207,7 @@ Public Class MarketingListItemProxy
             End If
             Return rtn
         Else
-            Dim rtn As ServerReplyContext = New ServerReplyContext
-            Return rtn
+            Return New ServerReplyContext
         End If
     End Function
     
@@ -225,8 +220,7 @@ Public Class MarketingListItemProxy
         ' table, is passed to GetToSyncAsync.
         Dim ValidateResponse As ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
         If ValidateResponse.Success = True Then
-            Dim rtn As ServerLKModelListReplyContext(Of syncMarketingListItemModel) = Await Me.GetToSyncAsync(Of syncMarketingListItemModel)("MarketingListItem", ValidateResponse.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return rtn
+            Return Await Me.GetToSyncAsync(Of syncMarketingListItemModel)("MarketingListItem", ValidateResponse.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim rtn As New ServerLKModelListReplyContext(Of syncMarketingListItemModel)
             rtn.SetError(ValidateResponse.ErrorContext, "")
@@ -240,8 +234,7 @@ Public Class MarketingListItemProxy
     Public Async Function UpdateMarketingListItemToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncMarketingListItemModel As syncMarketingListItemModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         Dim syncMarketingListItemModels As List(Of syncMarketingListItemModel) = New List(Of syncMarketingListItemModel)
         syncMarketingListItemModels.Add(syncMarketingListItemModel)
-        Dim rtn As ServerReplyContext = Await Me.UpdateMarketingListItemListToSyncAsync(RecordInSync, syncMarketingListItemModels, UseMasterDatabase)
-        Return rtn
+        Return Await Me.UpdateMarketingListItemListToSyncAsync(RecordInSync, syncMarketingListItemModels, UseMasterDatabase)
     End Function
     
     ''' <summary>

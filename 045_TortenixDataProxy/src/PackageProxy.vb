@@ -250,8 +250,7 @@ Public Class PackageProxy
 
         Dim lvModels = New List(Of syncPackageModel)
             lvModels.Add(syncPackageModel)
-        Dim lvrReply As ServerReplyContext = Await UpdatePackageListToSyncAsync(RecordInSync, lvModels, UseMasterDatabase)
-        Return lvrReply
+        Return Await UpdatePackageListToSyncAsync(RecordInSync, lvModels, UseMasterDatabase)
 
     End Function
 

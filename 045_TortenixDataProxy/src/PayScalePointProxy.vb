@@ -124,8 +124,7 @@ Public Class PayScalePointProxy
     Public Function LookupSQL(Optional UseMasterDatabase As Boolean = False) As String
         Dim sTmp As String = "tblPayScalePoint"
         If UseMasterDatabase = True Then sTmp &= "Master"
-        Dim sResult As String = "Select * from " & sTmp & ""
-        Return sResult
+        Return "Select * from " & sTmp & ""
     End Function
 
 
@@ -198,8 +197,7 @@ Public Class PayScalePointProxy
             lkl.SetError(ValidateTableReply.ErrorContext)
             Return lkl
         End If
-        Dim result = Await GetToSyncAsync(Of syncPayScalePointModel)("PayScalePoint", ValidateTableReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-        Return result
+        Return Await GetToSyncAsync(Of syncPayScalePointModel)("PayScalePoint", ValidateTableReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdatePayScalePointToSyncAsync(RecordInSync As Boolean, syncPayScalePointModel As syncPayScalePointModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)

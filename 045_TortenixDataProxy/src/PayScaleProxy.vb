@@ -87,8 +87,7 @@ Public Class PayScaleProxy
 #Region " Lookup "
 
     Public Shared Function ReadLookup(ByVal sdr As SqliteDataReader) As LKPayScaleModel
-        Dim m As LKPayScaleModel = New LKPayScaleModel With {.PayScale = System.Guid.Parse(sdr("PayScale")), .PayScaleDsc = sdr("PayScaleDsc"), .IsHourlyRate = sdr("IsHourlyRate"), .Archive = sdr("Archive")}
-        Return m
+        Return New LKPayScaleModel With {.PayScale = System.Guid.Parse(sdr("PayScale")), .PayScaleDsc = sdr("PayScaleDsc"), .IsHourlyRate = sdr("IsHourlyRate"), .Archive = sdr("Archive")}
     End Function
 
     Public Function LookupSQL(Optional UseMasterDatabase As Boolean = False) As String
@@ -104,15 +103,13 @@ Public Class PayScaleProxy
 #Region "PayScale"
     Public Async Function GetPayScaleListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of PayScaleModel))
         Dim [partial] As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim data As ServerModelListReplyContext(Of PayScaleModel) = Await MyBase.GetListAsync(Of PayScaleModel)("PayScale/GetPayScaleListAsync", [partial], UseMaster).ConfigureAwait(False)
-        Return data
+        Return Await MyBase.GetListAsync(Of PayScaleModel)("PayScale/GetPayScaleListAsync", [partial], UseMaster).ConfigureAwait(False)
     End Function
 
 
     Public Async Function GetPayScaleAsync(PayScale As Guid, PayScaleDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of PayScaleModel))
         Dim [partial] As String = $"PayScale={PayScale}&PayScaleDependantsMask={PayScaleDependantsMask}"
-        Dim data As ServerModelReplyContext(Of PayScaleModel) = Await MyBase.GetAsync(Of PayScaleModel)("PayScale", [partial], UseMaster).ConfigureAwait(False)
-        Return data
+        Return Await MyBase.GetAsync(Of PayScaleModel)("PayScale", [partial], UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdatePayScaleAsync(PayScaleModel As PayScaleModel, Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
@@ -128,8 +125,7 @@ Public Class PayScaleProxy
     Public Async Function GetPayScaleToSyncAsync(LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncPayScaleModel))
         Dim dr As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If dr.Success Then
-            Dim data As ServerLKModelListReplyContext(Of syncPayScaleModel) = Await GetToSyncAsync(Of syncPayScaleModel)("PayScale", dr.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return data
+            Return Await GetToSyncAsync(Of syncPayScaleModel)("PayScale", dr.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim ae As New ServerLKModelListReplyContext(Of syncPayScaleModel)
             ae.SetError(dr.ErrorContext, "")
@@ -138,8 +134,7 @@ Public Class PayScaleProxy
     End Function
 
     Public Async Function UpdatePayScaleToSyncAsync(RecordInSync As Boolean, syncPayScaleModel As syncPayScaleModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
-        Dim data As ServerReplyContext = Await UpdatePayScaleListToSyncAsync(RecordInSync, New List(Of syncPayScaleModel) From {syncPayScaleModel}, UseMasterDatabase)
-        Return data
+        Return Await UpdatePayScaleListToSyncAsync(RecordInSync, New List(Of syncPayScaleModel) From {syncPayScaleModel}, UseMasterDatabase)
     End Function
 
     Public Async Function UpdatePayScaleListToSyncAsync(RecordInSync As Boolean, syncPayScaleModels As List(Of syncPayScaleModel), Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)

@@ -127,8 +127,7 @@ Public Class ProductProxy
         Return result
     End Function
     Public Async Function UpdateProductToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncProductModel As syncProductModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
-        Dim cmd As ServerReplyContext = Await UpdateProductListToSyncAsync(RecordInSync, New List(Of syncProductModel) From {syncProductModel}, UseMasterDatabase)
-        Return cmd
+        Return Await UpdateProductListToSyncAsync(RecordInSync, New List(Of syncProductModel) From {syncProductModel}, UseMasterDatabase)
     End Function
     Public Async Function UpdateProductListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncProductModels As List(Of syncProductModel), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         Dim cmdResult As ServerReplyContext

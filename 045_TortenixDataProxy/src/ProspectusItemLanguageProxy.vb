@@ -126,26 +126,22 @@ Public Class ProspectusItemLanguageProxy
 
     Public Async Function GetProspectusItemLanguageListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel))
         Dim EndPoint As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim RetVal As Xperios.Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel) = Await Me.GetListAsync(Of ProspectusItemLanguageModel)("ProspectusItemLanguage/GetProspectusItemLanguageListAsync", EndPoint, UseMaster).ConfigureAwait(False)
-        Return RetVal
+        Return Await Me.GetListAsync(Of ProspectusItemLanguageModel)("ProspectusItemLanguage/GetProspectusItemLanguageListAsync", EndPoint, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetProspectusItemLanguageAsync(ProspectusItemLanguage As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelReplyContext(Of ProspectusItemLanguageModel))
         Dim EndPoint As String = $"ProspectusItemLanguage={ProspectusItemLanguage}"
-        Dim RetVal As Xperios.Core.ServerModelReplyContext(Of ProspectusItemLanguageModel) = Await Me.GetAsync(Of ProspectusItemLanguageModel)("ProspectusItemLanguage", EndPoint, UseMaster).ConfigureAwait(False)
-        Return RetVal
+        Return Await Me.GetAsync(Of ProspectusItemLanguageModel)("ProspectusItemLanguage", EndPoint, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetProspectusItemLanguageByProspectusItemAsync(ProspectusItem As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel))
         Dim EndPoint As String = $"ProspectusItem={ProspectusItem}"
-        Dim RetVal As Xperios.Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel) = Await Me.GetListAsync(Of ProspectusItemLanguageModel)("ProspectusItemLanguage/GetProspectusItemLanguageByProspectusItemAsync", EndPoint, UseMaster).ConfigureAwait(False)
-        Return RetVal
+        Return Await Me.GetListAsync(Of ProspectusItemLanguageModel)("ProspectusItemLanguage/GetProspectusItemLanguageByProspectusItemAsync", EndPoint, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetProspectusItemLanguageByLanguageAsync(Language As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel))
         Dim EndPoint As String = $"Language={Language}"
-        Dim RetVal As Xperios.Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel) = Await Me.GetListAsync(Of ProspectusItemLanguageModel)("ProspectusItemLanguage/GetProspectusItemLanguageByLanguageAsync", EndPoint, UseMaster).ConfigureAwait(False)
-        Return RetVal
+        Return Await Me.GetListAsync(Of ProspectusItemLanguageModel)("ProspectusItemLanguage/GetProspectusItemLanguageByLanguageAsync", EndPoint, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateProspectusItemLanguageAsync(ProspectusItemLanguageModel As ProspectusItemLanguageModel, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
@@ -177,8 +173,7 @@ Public Class ProspectusItemLanguageProxy
     Public Async Function GetProspectusItemLanguageToSyncAsync(LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, Optional UseMasterDatabase As Boolean = False) As Task(Of Models.ServerLKModelListReplyContext(Of Models.syncProspectusItemLanguageModel))
         Dim validateContext = Me.ValidateLocalTable(UseMasterDatabase)
         If validateContext.Success = True Then
-            Dim RetVal As Models.ServerLKModelListReplyContext(Of Models.syncProspectusItemLanguageModel) = Await Me.GetToSyncAsync(Of Models.syncProspectusItemLanguageModel)("ProspectusItemLanguage", validateContext.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return RetVal
+            Return Await Me.GetToSyncAsync(Of Models.syncProspectusItemLanguageModel)("ProspectusItemLanguage", validateContext.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim RetVal As New Models.ServerLKModelListReplyContext(Of Models.syncProspectusItemLanguageModel)
             RetVal.SetError(validateContext.ErrorContext)
@@ -190,8 +185,7 @@ Public Class ProspectusItemLanguageProxy
 
         Dim syncProspectusItemLanguageModels As New List(Of syncProspectusItemLanguageModel)
         syncProspectusItemLanguageModels.Add(syncProspectusItemLanguageModel)
-        Dim retVal As Xperios.Core.ServerReplyContext = Await UpdateProspectusItemLanguageListToSyncAsync(RecordInSync, syncProspectusItemLanguageModels, UseMasterDatabase)
-        Return retVal
+        Return Await UpdateProspectusItemLanguageListToSyncAsync(RecordInSync, syncProspectusItemLanguageModels, UseMasterDatabase)
     End Function
 
     Public Async Function UpdateProspectusItemLanguageListToSyncAsync(RecordInSync As Boolean, syncProspectusItemLanguageModels As List(Of syncProspectusItemLanguageModel), Optional UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)

@@ -11,8 +11,7 @@ Partial Public Class PupilProxy
         ' ConfigureAwait(False) keeps the continuation off the caller's synchronization
         ' context, so a caller blocking on this task from a UI thread does not deadlock on
         ' this await.
-        Dim replyObject = Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilListAsync", arguments, UseMaster).ConfigureAwait(False)
-        Return replyObject
+        Return Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilListAsync", arguments, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetPupilAsync(ByVal PupilID As Guid, ByVal IncludeContact As Boolean, Optional ByVal UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelReplyContext(Of Models.PupilModel))
@@ -20,8 +19,7 @@ Partial Public Class PupilProxy
         ' query string.
         Dim arguments As String = String.Format("PupilID={0}&IncludeContact={1}", PupilID, IncludeContact)
         ' This call targets the bare "Pupil" route, not a named action like the list calls.
-        Dim replyObject = Await GetAsync(Of Models.PupilModel)("Pupil", arguments, UseMaster).ConfigureAwait(False)
-        Return replyObject
+        Return Await GetAsync(Of Models.PupilModel)("Pupil", arguments, UseMaster).ConfigureAwait(False)
     End Function
 
 #End Region
@@ -34,32 +32,27 @@ Partial Public Class PupilProxy
     ''' </summary>
     Public Async Function GetPupilByDisability6Async(ByVal Disability6 As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.PupilModel))
         Dim arguments As String = String.Format("Disability6={0}", Disability6)
-        Dim replyObject = Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilByDisability6Async", arguments, UseMaster).ConfigureAwait(False)
-        Return replyObject
+        Return Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilByDisability6Async", arguments, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetPupilByDisability7Async(ByVal Disability7 As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.PupilModel))
         Dim arguments As String = String.Format("Disability7={0}", Disability7)
-        Dim replyObject = Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilByDisability7Async", arguments, UseMaster).ConfigureAwait(False)
-        Return replyObject
+        Return Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilByDisability7Async", arguments, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetPupilByDisability8Async(ByVal Disability8 As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.PupilModel))
         Dim arguments As String = String.Format("Disability8={0}", Disability8)
-        Dim replyObject = Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilByDisability8Async", arguments, UseMaster).ConfigureAwait(False)
-        Return replyObject
+        Return Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilByDisability8Async", arguments, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetPupilByDisability1Async(ByVal Disability1 As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.PupilModel))
         Dim arguments As String = String.Format("Disability1={0}", Disability1)
-        Dim replyObject = Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilByDisability1Async", arguments, UseMaster).ConfigureAwait(False)
-        Return replyObject
+        Return Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilByDisability1Async", arguments, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetPupilByDisability2Async(ByVal Disability2 As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.PupilModel))
         Dim arguments As String = String.Format("Disability2={0}", Disability2)
-        Dim replyObject = Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilByDisability2Async", arguments, UseMaster).ConfigureAwait(False)
-        Return replyObject
+        Return Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilByDisability2Async", arguments, UseMaster).ConfigureAwait(False)
     End Function
 
 #End Region

@@ -18,8 +18,7 @@ Partial Public Class PupilProxy
         Dim objCriteria As String = String.Format("Email={0}", Uri.EscapeDataString(If(Email, "")))
         ' The reply is a list, so a lookup can return no pupils or several, and callers must
         ' handle both.
-        Dim objReply As ServerModelListReplyContext(Of PupilModel) = Await Me.GetListAsync(Of PupilModel)("Pupil/GetPupilByEmailAsync", objCriteria, UseMaster).ConfigureAwait(False)
-        Return objReply
+        Return Await Me.GetListAsync(Of PupilModel)("Pupil/GetPupilByEmailAsync", objCriteria, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -31,8 +30,7 @@ Partial Public Class PupilProxy
         ' This works like the email lookup but matches the work email field. It also returns a
         ' list.
         Dim objCriteria As String = String.Format("WorkEmail={0}", Uri.EscapeDataString(If(WorkEmail, "")))
-        Dim objReply As ServerModelListReplyContext(Of PupilModel) = Await Me.GetListAsync(Of PupilModel)("Pupil/GetPupilByWorkEmailAsync", objCriteria, UseMaster).ConfigureAwait(False)
-        Return objReply
+        Return Await Me.GetListAsync(Of PupilModel)("Pupil/GetPupilByWorkEmailAsync", objCriteria, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -47,8 +45,7 @@ Partial Public Class PupilProxy
         Dim objCriteria As String = "PupilID=" + PupilID.ToString
         ' The JSON comes back as an unparsed string, so this layer never needs the dietary
         ' needs type.
-        Dim objReply As ServerObjectReplyContext(Of String) = Await Me.GetObjectAsync(Of String)("Pupil/GetPupilDietaryNeedsAsync", objCriteria, UseMaster).ConfigureAwait(False)
-        Return objReply
+        Return Await Me.GetObjectAsync(Of String)("Pupil/GetPupilDietaryNeedsAsync", objCriteria, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -59,8 +56,7 @@ Partial Public Class PupilProxy
     ''' <returns></returns>
     Public Async Function GetPupilMedicalNotesAsync(ByVal PupilID As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerObjectReplyContext(Of String))
         Dim objCriteria As String = "PupilID=" + PupilID.ToString
-        Dim objReply As ServerObjectReplyContext(Of String) = Await Me.GetObjectAsync(Of String)("Pupil/GetPupilMedicalNotesAsync", objCriteria, UseMaster).ConfigureAwait(False)
-        Return objReply
+        Return Await Me.GetObjectAsync(Of String)("Pupil/GetPupilMedicalNotesAsync", objCriteria, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -71,8 +67,7 @@ Partial Public Class PupilProxy
     Public Async Function GetPupilMedicalInformationXMLAsync(ByVal PupilID As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerObjectReplyContext(Of String))
         Dim objCriteria As String = "PupilID=" + PupilID.ToString
         ' The XML is also returned as an unparsed string. Any parsing is left to the caller.
-        Dim objReply As ServerObjectReplyContext(Of String) = Await Me.GetObjectAsync(Of String)("Pupil/GetPupilMedicalInformationXMLAsync", objCriteria, UseMaster).ConfigureAwait(False)
-        Return objReply
+        Return Await Me.GetObjectAsync(Of String)("Pupil/GetPupilMedicalInformationXMLAsync", objCriteria, UseMaster).ConfigureAwait(False)
     End Function
 
 
@@ -84,8 +79,7 @@ Partial Public Class PupilProxy
     Public Async Function GetPupilDisabilityNoteAsync(ByVal PupilID As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerObjectReplyContext(Of String))
 
         Dim objCriteria As String = "PupilID=" + PupilID.ToString
-        Dim objReply As ServerObjectReplyContext(Of String) = Await Me.GetObjectAsync(Of String)("Pupil/GetPupilDisabilityNoteAsync", objCriteria, UseMaster).ConfigureAwait(False)
-        Return objReply
+        Return Await Me.GetObjectAsync(Of String)("Pupil/GetPupilDisabilityNoteAsync", objCriteria, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>

@@ -29,8 +29,7 @@ Partial Public Class PupilProxy
         ' path.
         Dim ToSyncUpdateList = New List(Of syncPupilModel)
         ToSyncUpdateList.Add(syncPupilModel)
-        Dim reply = Await UpdatePupilListToSyncAsync(RecordInSync, ToSyncUpdateList, UseMasterDatabase)
-        Return reply
+        Return Await UpdatePupilListToSyncAsync(RecordInSync, ToSyncUpdateList, UseMasterDatabase)
     End Function
 
 #End Region

@@ -103,8 +103,7 @@ Public Class QueryProxy
     ''' <returns></returns>
     Public Async Function GetQueryListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of QueryModel))
         Dim ArgsList As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim TempCmd As ServerModelListReplyContext(Of QueryModel) = Await GetListAsync(Of QueryModel)("Query/GetQueryListAsync", ArgsList, UseMaster).ConfigureAwait(False)
-        Return TempCmd
+        Return Await GetListAsync(Of QueryModel)("Query/GetQueryListAsync", ArgsList, UseMaster).ConfigureAwait(False)
     End Function
     ''' <summary>
     ''' Will retrieve a Master Tortenix Query record from the server based on the ID field.
@@ -114,8 +113,7 @@ Public Class QueryProxy
     ''' <returns>return instance of Tortenix.Models.QueryModel.</returns>
     Public Async Function GetQueryAsync(QueryID As Guid, QueryDependantsMask As Int32, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of QueryModel))
         Dim ArgsList As String = String.Format("QueryID={0}&QueryDependantsMask={1}", QueryID, QueryDependantsMask)
-        Dim TempCmd As ServerModelReplyContext(Of QueryModel) = Await GetAsync(Of QueryModel)("Query", ArgsList, UseMaster).ConfigureAwait(False)
-        Return TempCmd
+        Return Await GetAsync(Of QueryModel)("Query", ArgsList, UseMaster).ConfigureAwait(False)
     End Function
     ''' <summary>
     ''' Will retrieve the SQL code of a Tortenix Query record from the server based on the ID field.
@@ -126,8 +124,7 @@ Public Class QueryProxy
     Public Async Function GetQueryQuerySQLAsync(QueryID As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerObjectReplyContext(Of String))
         Dim ArgsList As String
         ArgsList = "QueryID=" & QueryID.ToString()
-        Dim TempCmd As ServerObjectReplyContext(Of String) = Await GetObjectAsync(Of String)("Query/GetQueryQuerySQLAsync", ArgsList, UseMaster).ConfigureAwait(False)
-        Return TempCmd
+        Return Await GetObjectAsync(Of String)("Query/GetQueryQuerySQLAsync", ArgsList, UseMaster).ConfigureAwait(False)
     End Function
     ''' <summary>
     ''' Upload the model to server to be updated or inserted into the System Tortenix.Models.QueryModel database table.
@@ -163,8 +160,7 @@ Public Class QueryProxy
     Public Async Function UpdateQueryToSyncAsync(RecordInSync As Boolean, syncQueryModel As syncQueryModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         Dim syncModelList As New List(Of syncQueryModel)
         syncModelList.Add(syncQueryModel)
-        Dim rtnCmd As ServerReplyContext = Await UpdateQueryListToSyncAsync(RecordInSync, syncModelList, UseMasterDatabase)
-        Return rtnCmd
+        Return Await UpdateQueryListToSyncAsync(RecordInSync, syncModelList, UseMasterDatabase)
     End Function
     Public Async Function UpdateQueryListToSyncAsync(RecordInSync As Boolean, syncQueryModels As List(Of syncQueryModel),
                                                      Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)

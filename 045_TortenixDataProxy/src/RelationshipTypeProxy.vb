@@ -169,8 +169,7 @@ Public Class RelationshipTypeProxy
         ' GetToSyncAsync.
         Dim RC As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If RC.Success Then
-            Dim ReplyItem As ServerLKModelListReplyContext(Of syncRelationshipTypeModel) = Await GetToSyncAsync(Of syncRelationshipTypeModel)("RelationshipType", RC.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return ReplyItem
+            Return Await GetToSyncAsync(Of syncRelationshipTypeModel)("RelationshipType", RC.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim ReplyItem As New Models.ServerLKModelListReplyContext(Of syncRelationshipTypeModel)
             ReplyItem.SetError(RC.ErrorContext, "")

@@ -136,8 +136,7 @@ Public Class ReportDisciplineCommentProxy
     ''' <param name="UseMaster">Optional parameter : If used a true value will obtain data from remote database used to store master type data</param>
     ''' <returns></returns>
     Public Async Function GetReportDisciplineCommentListAsync(ByVal IncludeArchive As Boolean, ByVal Offset As Integer, ByVal Take As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ReportDisciplineCommentModel))
-        Dim ctx As ServerModelListReplyContext(Of ReportDisciplineCommentModel) = DirectCast(Await GetListAsync(Of ReportDisciplineCommentModel)($"ReportDisciplineComment/GetReportDisciplineCommentListAsync", $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}", UseMaster).ConfigureAwait(False), ServerModelListReplyContext(Of ReportDisciplineCommentModel))
-        Return ctx
+        Return DirectCast(Await GetListAsync(Of ReportDisciplineCommentModel)($"ReportDisciplineComment/GetReportDisciplineCommentListAsync", $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}", UseMaster).ConfigureAwait(False), ServerModelListReplyContext(Of ReportDisciplineCommentModel))
     End Function
 
     ''' <summary>
@@ -147,8 +146,7 @@ Public Class ReportDisciplineCommentProxy
     ''' <param name="UseMaster">Optional parameter : If used a true value will obtain data from remote database used to store master type data</param>
     ''' <returns>Server Reply Context object </returns>
     Public Async Function GetReportDisciplineCommentAsync(ByVal ReportDisciplineComment As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of ReportDisciplineCommentModel))
-        Dim ctx As ServerModelReplyContext(Of ReportDisciplineCommentModel) = DirectCast(Await GetAsync(Of ReportDisciplineCommentModel)($"ReportDisciplineComment", $"ReportDisciplineComment={ReportDisciplineComment}", UseMaster).ConfigureAwait(False), ServerModelReplyContext(Of ReportDisciplineCommentModel))
-        Return ctx
+        Return DirectCast(Await GetAsync(Of ReportDisciplineCommentModel)($"ReportDisciplineComment", $"ReportDisciplineComment={ReportDisciplineComment}", UseMaster).ConfigureAwait(False), ServerModelReplyContext(Of ReportDisciplineCommentModel))
     End Function
 
     ''' <summary>
@@ -158,8 +156,7 @@ Public Class ReportDisciplineCommentProxy
     ''' <param name="UseMaster">Optional parameter : If used a true value will obtain data from remote database used to store master type data</param>
     ''' <returns></returns>
     Public Async Function GetReportDisciplineCommentByReportCommentAsync(ByVal ReportComment As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ReportDisciplineCommentModel))
-        Dim ctx As ServerModelListReplyContext(Of ReportDisciplineCommentModel) = DirectCast(Await GetListAsync(Of ReportDisciplineCommentModel)($"ReportDisciplineComment/GetReportDisciplineCommentByReportCommentAsync", $"ReportComment={ReportComment}", UseMaster).ConfigureAwait(False), ServerModelListReplyContext(Of ReportDisciplineCommentModel))
-        Return ctx
+        Return DirectCast(Await GetListAsync(Of ReportDisciplineCommentModel)($"ReportDisciplineComment/GetReportDisciplineCommentByReportCommentAsync", $"ReportComment={ReportComment}", UseMaster).ConfigureAwait(False), ServerModelListReplyContext(Of ReportDisciplineCommentModel))
     End Function
 
     ''' <summary>
@@ -169,8 +166,7 @@ Public Class ReportDisciplineCommentProxy
     ''' <param name="UseMaster">Optional parameter : If used a true value will obtain data from remote database used to store master type data</param>
     ''' <returns></returns>
     Public Async Function GetReportDisciplineCommentByReportDisciplineAsync(ByVal ReportDiscipline As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ReportDisciplineCommentModel))
-        Dim ctx As ServerModelListReplyContext(Of ReportDisciplineCommentModel) = DirectCast(Await GetListAsync(Of ReportDisciplineCommentModel)($"ReportDisciplineComment/GetReportDisciplineCommentByReportDisciplineAsync", $"ReportDiscipline={ReportDiscipline}", UseMaster).ConfigureAwait(False), ServerModelListReplyContext(Of ReportDisciplineCommentModel))
-        Return ctx
+        Return DirectCast(Await GetListAsync(Of ReportDisciplineCommentModel)($"ReportDisciplineComment/GetReportDisciplineCommentByReportDisciplineAsync", $"ReportDiscipline={ReportDiscipline}", UseMaster).ConfigureAwait(False), ServerModelListReplyContext(Of ReportDisciplineCommentModel))
     End Function
 
     Public Async Function UpdateReportDisciplineCommentAsync(ByVal ReportDisciplineCommentModel As ReportDisciplineCommentModel, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerReplyContext)
@@ -211,8 +207,7 @@ Public Class ReportDisciplineCommentProxy
     End Function
 
     Public Async Function UpdateReportDisciplineCommentToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncReportDisciplineCommentModel As syncReportDisciplineCommentModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
-        Dim ctx As ServerReplyContext = Await UpdateReportDisciplineCommentListToSyncAsync(RecordInSync, New List(Of syncReportDisciplineCommentModel) From {syncReportDisciplineCommentModel}, UseMasterDatabase)
-        Return ctx
+        Return Await UpdateReportDisciplineCommentListToSyncAsync(RecordInSync, New List(Of syncReportDisciplineCommentModel) From {syncReportDisciplineCommentModel}, UseMasterDatabase)
     End Function
 
     Public Async Function UpdateReportDisciplineCommentListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncReportDisciplineCommentModels As List(Of syncReportDisciplineCommentModel), Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)

@@ -218,8 +218,7 @@ Public Class ReportTechniqueLevelProxy
         ' whether it was just created.
         Dim validTable = ValidateLocalTable(UseMasterDatabase)
         If validTable.Success Then
-            Dim getModels = Await GetToSyncAsync(Of syncReportTechniqueLevelModel)("ReportTechniqueLevel", validTable.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return getModels
+            Return Await GetToSyncAsync(Of syncReportTechniqueLevelModel)("ReportTechniqueLevel", validTable.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim rtn = New ServerLKModelListReplyContext(Of syncReportTechniqueLevelModel)()
             rtn.SetError(validTable.ErrorContext, "")

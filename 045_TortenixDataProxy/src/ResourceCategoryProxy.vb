@@ -139,8 +139,7 @@ Public Class ResourceCategoryProxy
     Public Async Function GetResourceCategoryToSyncAsync(ByVal LastSyncDateTime As Date, ByVal Offset As Integer, ByVal Take As Integer, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncResourceCategoryModel))
         Dim CheckRet As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If (CheckRet.Success = True) Then
-            Dim retval As ServerLKModelListReplyContext(Of syncResourceCategoryModel) = Await GetToSyncAsync(Of syncResourceCategoryModel)("ResourceCategory", CheckRet.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return retval
+            Return Await GetToSyncAsync(Of syncResourceCategoryModel)("ResourceCategory", CheckRet.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim retval As New ServerLKModelListReplyContext(Of syncResourceCategoryModel)
             retval.SetError(CheckRet.ErrorContext, "")

@@ -123,14 +123,12 @@ Public Class ResourceLocationProxy
         ' Booleans interpolate as True or False, giving for example
         ' IncludeArchive=False&Offset=0&Take=50.
         Dim strPredicate As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim objReply As ServerModelListReplyContext(Of ResourceLocationModel) = Await MyBase.GetListAsync(Of ResourceLocationModel)("ResourceLocation/GetResourceLocationListAsync", strPredicate, UseMaster).ConfigureAwait(False)
-        Return objReply
+        Return Await MyBase.GetListAsync(Of ResourceLocationModel)("ResourceLocation/GetResourceLocationListAsync", strPredicate, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Overloads Async Function GetResourceLocationAsync(ByVal ResourceLocation As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of ResourceLocationModel))
         Dim strPredicate As String = $"ResourceLocation={ResourceLocation}"
-        Dim objReply As ServerModelReplyContext(Of ResourceLocationModel) = Await MyBase.GetAsync(Of ResourceLocationModel)("ResourceLocation", strPredicate, UseMaster).ConfigureAwait(False)
-        Return objReply
+        Return Await MyBase.GetAsync(Of ResourceLocationModel)("ResourceLocation", strPredicate, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -151,8 +149,7 @@ Public Class ResourceLocationProxy
         ' whether the local table was current or just rebuilt.
         Dim objValidateTableResponse As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If objValidateTableResponse.Success = True Then
-            Dim objReply As ServerLKModelListReplyContext(Of syncResourceLocationModel) = Await MyBase.GetToSyncAsync(Of syncResourceLocationModel)("ResourceLocation", objValidateTableResponse.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return objReply
+            Return Await MyBase.GetToSyncAsync(Of syncResourceLocationModel)("ResourceLocation", objValidateTableResponse.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim objReply As New ServerLKModelListReplyContext(Of syncResourceLocationModel)
             objReply.SetError(objValidateTableResponse.ErrorContext)
@@ -166,8 +163,7 @@ Public Class ResourceLocationProxy
     Public Overloads Async Function UpdateResourceLocationToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncResourceLocationModel As syncResourceLocationModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         Dim lstResourceLocations As New List(Of syncResourceLocationModel)
         lstResourceLocations.Add(syncResourceLocationModel)
-        Dim objReply As ServerReplyContext = Await UpdateResourceLocationListToSyncAsync(RecordInSync, lstResourceLocations, UseMasterDatabase)
-        Return objReply
+        Return Await UpdateResourceLocationListToSyncAsync(RecordInSync, lstResourceLocations, UseMasterDatabase)
     End Function
 
     ''' <summary>

@@ -145,8 +145,7 @@ Public Class ResourceTypeProxy
     Public Async Function GetResourceTypeAsync(ByVal ResourceType As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of ResourceTypeModel))
 
         Dim _URI As String = String.Format("ResourceType={0}", ResourceType)
-        Dim RVal As ServerModelReplyContext(Of ResourceTypeModel) = Await GetAsync(Of ResourceTypeModel)("ResourceType", _URI, UseMaster).ConfigureAwait(False)
-        Return RVal
+        Return Await GetAsync(Of ResourceTypeModel)("ResourceType", _URI, UseMaster).ConfigureAwait(False)
 
     End Function
 

@@ -273,8 +273,7 @@ Partial Public Class SchoolProxy
     Dim QueryString As String = $"LikeTown={Uri.EscapeDataString(If(LikeTown, ""))}&LikeName={Uri.EscapeDataString(If(LikeName, ""))}"
     ' ConfigureAwait(False) resumes off the caller's synchronization context, so a caller that
     ' blocks on the task does not deadlock a UI thread.
-    Dim RetValue = Await Me.GetListAsync(Of Models.School_FindSchoolsModel)("School/FindSchoolsAsync", QueryString, UseMaster).ConfigureAwait(False)
-    Return RetValue
+    Return Await Me.GetListAsync(Of Models.School_FindSchoolsModel)("School/FindSchoolsAsync", QueryString, UseMaster).ConfigureAwait(False)
   End Function
 #End Region
 

@@ -26,15 +26,13 @@ Partial Public Class ServiceTypeProxy
     Public Async Function GetServiceTypeByEmailTemplateWithdrawalProcessedAsync(EmailTemplateWithdrawalProcessed As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ServiceTypeModel))
         Dim args As String = String.Format("EmailTemplateWithdrawalProcessed={0}", EmailTemplateWithdrawalProcessed)
         ' This route and the key above must be edited together, as in each method here.
-        Dim serverResponse = Await GetListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeByEmailTemplateWithdrawalProcessedAsync", args, UseMaster).ConfigureAwait(False)
-        Return serverResponse
+        Return Await GetListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeByEmailTemplateWithdrawalProcessedAsync", args, UseMaster).ConfigureAwait(False)
     End Function 'GetServiceTypeByEmailTemplateWithdrawalProcessedAsync
 
     <DebuggerStepThrough()>
     Public Async Function GetServiceTypeByEmailTemplateApplicationAcceptedAsync(EmailTemplateApplicationAccepted As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ServiceTypeModel))
         Dim args As String = String.Format("EmailTemplateApplicationAccepted={0}", EmailTemplateApplicationAccepted)
-        Dim serverResponse = Await GetListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeByEmailTemplateApplicationAcceptedAsync", args, UseMaster).ConfigureAwait(False)
-        Return serverResponse
+        Return Await GetListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeByEmailTemplateApplicationAcceptedAsync", args, UseMaster).ConfigureAwait(False)
     End Function 'GetServiceTypeByEmailTemplateApplicationAcceptedAsync
 
     <DebuggerStepThrough()>
@@ -42,23 +40,20 @@ Partial Public Class ServiceTypeProxy
         ' Key and route are literals taken as spelled. Renaming the parameter or method leaves
         ' the request unchanged.
         Dim args As String = String.Format("EmailTemplateApplicationForApprovalSucesss={0}", EmailTemplateApplicationForApprovalSucesss)
-        Dim serverResponse = Await GetListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeByEmailTemplateApplicationForApprovalSucesssAsync", args, UseMaster).ConfigureAwait(False)
-        Return serverResponse
+        Return Await GetListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeByEmailTemplateApplicationForApprovalSucesssAsync", args, UseMaster).ConfigureAwait(False)
     End Function 'GetServiceTypeByEmailTemplateApplicationForApprovalSucesssAsync
 
     <DebuggerStepThrough()>
     Public Async Function GetServiceTypeByEmailTemplateApplicationRejectedAsync(EmailTemplateApplicationRejected As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ServiceTypeModel))
         Dim args As String = String.Format("EmailTemplateApplicationRejected={0}", EmailTemplateApplicationRejected)
-        Dim serverResponse = Await GetListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeByEmailTemplateApplicationRejectedAsync", args, UseMaster).ConfigureAwait(False)
-        Return serverResponse
+        Return Await GetListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeByEmailTemplateApplicationRejectedAsync", args, UseMaster).ConfigureAwait(False)
     End Function 'GetServiceTypeByEmailTemplateApplicationRejectedAsync
 
     <DebuggerStepThrough()>
     Public Async Function GetServiceTypeByEmailTemplateWaitingListAsync(EmailTemplateWaitingList As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of ServiceTypeModel))
         Dim args As String = String.Format("EmailTemplateWaitingList={0}", EmailTemplateWaitingList)
         ' Every method sends UseMaster on untouched, so it defaults to False when omitted.
-        Dim serverResponse = Await GetListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeByEmailTemplateWaitingListAsync", args, UseMaster).ConfigureAwait(False)
-        Return serverResponse
+        Return Await GetListAsync(Of ServiceTypeModel)("ServiceType/GetServiceTypeByEmailTemplateWaitingListAsync", args, UseMaster).ConfigureAwait(False)
     End Function 'GetServiceTypeByEmailTemplateWaitingListAsync
 
 End Class

@@ -23,8 +23,7 @@ Public Class StudyMemberItemProxy
         ' 21 to 30.
         Dim Pramas As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
         ' ConfigureAwait(False) lets the call resume off the caller's context.
-        Dim _Response As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemListAsync", Pramas, UseMaster).ConfigureAwait(False)
-        Return _Response
+        Return Await GetListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemListAsync", Pramas, UseMaster).ConfigureAwait(False)
     End Function
 
 
@@ -34,8 +33,7 @@ Public Class StudyMemberItemProxy
         Dim Pramas As String = $"StudyMemberItem={StudyMemberItem}"
         ' A single entry is read from the bare "StudyMemberItem" path, while the list reads
         ' use named sub-paths.
-        Dim _Response As ServerModelReplyContext(Of StudyMemberItemModel) = Await GetAsync(Of StudyMemberItemModel)("StudyMemberItem", Pramas, UseMaster).ConfigureAwait(False)
-        Return _Response
+        Return Await GetAsync(Of StudyMemberItemModel)("StudyMemberItem", Pramas, UseMaster).ConfigureAwait(False)
     End Function
 
 
@@ -43,8 +41,7 @@ Public Class StudyMemberItemProxy
     ''' <returns>获取到的记录</returns>
     Public Async Function GetStudyMemberItemByStudyItemAsync(StudyItem As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
         Dim Pramas As String = $"StudyItem={StudyItem}"
-        Dim _Response As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemByStudyItemAsync", Pramas, UseMaster).ConfigureAwait(False)
-        Return _Response
+        Return Await GetListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemByStudyItemAsync", Pramas, UseMaster).ConfigureAwait(False)
     End Function
 
 
@@ -52,8 +49,7 @@ Public Class StudyMemberItemProxy
     ''' <returns>获取到的记录</returns>
     Public Async Function GetStudyMemberItemByStudyMemberAsync(StudyMember As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of StudyMemberItemModel))
         Dim Pramas As String = $"StudyMember={StudyMember}"
-        Dim _Response As ServerModelListReplyContext(Of StudyMemberItemModel) = Await GetListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemByStudyMemberAsync", Pramas, UseMaster).ConfigureAwait(False)
-        Return _Response
+        Return Await GetListAsync(Of StudyMemberItemModel)("StudyMemberItem/GetStudyMemberItemByStudyMemberAsync", Pramas, UseMaster).ConfigureAwait(False)
     End Function
 
 #End Region

@@ -19,8 +19,7 @@ Partial Public Class StudyMemberProxy
         Dim Parameter As String = String.Format("AuditionApplicant={0}", AuditionApplicant)
         ' ConfigureAwait(False) means the continuation does not resume on the caller's context. A
         ' caller that blocks on this task from a UI thread does not deadlock here.
-        Dim Reply As ServerModelListReplyContext(Of StudyMemberModel) = Await Me.GetListAsync(Of StudyMemberModel)("StudyMember/GetStudyMemberByAuditionApplicantAsync", Parameter, UseMaster).ConfigureAwait(False)
-        Return Reply
+        Return Await Me.GetListAsync(Of StudyMemberModel)("StudyMember/GetStudyMemberByAuditionApplicantAsync", Parameter, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -29,8 +28,7 @@ Partial Public Class StudyMemberProxy
     <DebuggerStepThrough()>
     Public Async Function GetStudyMemberByLeaveReasonAsync(LeaveReason As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of StudyMemberModel))
         Dim Parameter As String = String.Format("LeaveReason={0}", LeaveReason)
-        Dim Reply As ServerModelListReplyContext(Of StudyMemberModel) = Await Me.GetListAsync(Of StudyMemberModel)("StudyMember/GetStudyMemberByLeaveReasonAsync", Parameter, UseMaster).ConfigureAwait(False)
-        Return Reply
+        Return Await Me.GetListAsync(Of StudyMemberModel)("StudyMember/GetStudyMemberByLeaveReasonAsync", Parameter, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -39,8 +37,7 @@ Partial Public Class StudyMemberProxy
     <DebuggerStepThrough()>
     Public Async Function GetStudyMemberByVATCodeAsync(VATCode As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of StudyMemberModel))
         Dim Parameter As String = String.Format("VATCode={0}", VATCode)
-        Dim Reply As ServerModelListReplyContext(Of StudyMemberModel) = Await Me.GetListAsync(Of StudyMemberModel)("StudyMember/GetStudyMemberByVATCodeAsync", Parameter, UseMaster).ConfigureAwait(False)
-        Return Reply
+        Return Await Me.GetListAsync(Of StudyMemberModel)("StudyMember/GetStudyMemberByVATCodeAsync", Parameter, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -49,8 +46,7 @@ Partial Public Class StudyMemberProxy
     <DebuggerStepThrough()>
     Public Async Function GetStudyMemberByBursary1Async(Bursary1 As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of StudyMemberModel))
         Dim Parameter As String = String.Format("Bursary1={0}", Bursary1)
-        Dim Reply As ServerModelListReplyContext(Of StudyMemberModel) = Await Me.GetListAsync(Of StudyMemberModel)("StudyMember/GetStudyMemberByBursary1Async", Parameter, UseMaster).ConfigureAwait(False)
-        Return Reply
+        Return Await Me.GetListAsync(Of StudyMemberModel)("StudyMember/GetStudyMemberByBursary1Async", Parameter, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -61,8 +57,7 @@ Partial Public Class StudyMemberProxy
         ' Guid.ToString() gives the same "D" form as String.Format above.
         Dim Parameter As String = "StudyMember=" & StudyMember.ToString()
         ' The reply holds a raw string, not a model. Parsing it is left to the caller.
-        Dim Reply As ServerObjectReplyContext(Of String) = Await Me.GetObjectAsync(Of String)("StudyMember/GetStudyMemberOfferInfoAsync", Parameter, UseMaster).ConfigureAwait(False)
-        Return Reply
+        Return Await Me.GetObjectAsync(Of String)("StudyMember/GetStudyMemberOfferInfoAsync", Parameter, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>
@@ -71,8 +66,7 @@ Partial Public Class StudyMemberProxy
     <DebuggerStepThrough()>
     Public Async Function GetStudyMemberChangeRequestInfoAsync(StudyMember As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerObjectReplyContext(Of String))
         Dim Parameter As String = "StudyMember=" & StudyMember.ToString()
-        Dim Reply As ServerObjectReplyContext(Of String) = Await Me.GetObjectAsync(Of String)("StudyMember/GetStudyMemberChangeRequestInfoAsync", Parameter, UseMaster).ConfigureAwait(False)
-        Return Reply
+        Return Await Me.GetObjectAsync(Of String)("StudyMember/GetStudyMemberChangeRequestInfoAsync", Parameter, UseMaster).ConfigureAwait(False)
     End Function
 
     ''' <summary>

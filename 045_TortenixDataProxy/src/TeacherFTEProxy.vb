@@ -96,18 +96,15 @@ Public Class TeacherFTEProxy
    End Function
    Public Async Function GetTeacherFTEListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of TeacherFTEModel))
       Dim Parameters As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-      Dim rp As ServerModelListReplyContext(Of TeacherFTEModel) = Await GetListAsync(Of TeacherFTEModel)("TeacherFTE/GetTeacherFTEListAsync", Parameters, UseMaster).ConfigureAwait(False)
-      Return rp
+      Return Await GetListAsync(Of TeacherFTEModel)("TeacherFTE/GetTeacherFTEListAsync", Parameters, UseMaster).ConfigureAwait(False)
    End Function
    Public Async Function GetTeacherFTEAsync(TeacherFTE As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of TeacherFTEModel))
       Dim Parameters As String = $"TeacherFTE={TeacherFTE}"
-      Dim rp As ServerModelReplyContext(Of TeacherFTEModel) = Await GetAsync(Of TeacherFTEModel)("TeacherFTE", Parameters, UseMaster).ConfigureAwait(False)
-      Return rp
+      Return Await GetAsync(Of TeacherFTEModel)("TeacherFTE", Parameters, UseMaster).ConfigureAwait(False)
    End Function
    Public Async Function GetTeacherFTEByTeacherIDAsync(TeacherID As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of TeacherFTEModel))
       Dim Parameters As String = $"TeacherID={TeacherID}"
-      Dim rp As ServerModelListReplyContext(Of TeacherFTEModel) = Await GetListAsync(Of TeacherFTEModel)("TeacherFTE/GetTeacherFTEByTeacherIDAsync", Parameters, UseMaster).ConfigureAwait(False)
-      Return rp
+      Return Await GetListAsync(Of TeacherFTEModel)("TeacherFTE/GetTeacherFTEByTeacherIDAsync", Parameters, UseMaster).ConfigureAwait(False)
    End Function
    Public Async Function UpdateTeacherFTEAsync(TeacherFTEModel As TeacherFTEModel, Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
       Dim rp As ServerReplyContext = Await UpdateAsync(Of TeacherFTEModel)("TeacherFTE", TeacherFTEModel, UseMaster).ConfigureAwait(False)
@@ -131,8 +128,7 @@ Public Class TeacherFTEProxy
    Public Async Function GetTeacherFTEToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncTeacherFTEModel))
       Dim rpValidate As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
       If rpValidate.Success Then
-         Dim rp As ServerLKModelListReplyContext(Of syncTeacherFTEModel) = Await GetToSyncAsync(Of syncTeacherFTEModel)("TeacherFTE", rpValidate.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-         Return rp
+         Return Await GetToSyncAsync(Of syncTeacherFTEModel)("TeacherFTE", rpValidate.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
       Else
          Dim Result As New ServerLKModelListReplyContext(Of syncTeacherFTEModel)
          Result.SetError(rpValidate.ErrorContext, "")
@@ -140,8 +136,7 @@ Public Class TeacherFTEProxy
       End If
    End Function
    Public Async Function UpdateTeacherFTEToSyncAsync(RecordInSync As Boolean, syncTeacherFTEModel As syncTeacherFTEModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
-      Dim rp As ServerReplyContext = Await UpdateTeacherFTEListToSyncAsync(RecordInSync, New List(Of syncTeacherFTEModel) From {syncTeacherFTEModel}, UseMasterDatabase)
-      Return rp
+      Return Await UpdateTeacherFTEListToSyncAsync(RecordInSync, New List(Of syncTeacherFTEModel) From {syncTeacherFTEModel}, UseMasterDatabase)
    End Function
    Public Async Function UpdateTeacherFTEListToSyncAsync(RecordInSync As Boolean, syncTeacherFTEModels As List(Of syncTeacherFTEModel), Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
       Dim rpValidate As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)

@@ -86,8 +86,7 @@ Public Class TeacherQualificationProxy
     Public Function LookupSQL(Optional UseMasterDatabase As Boolean = False) As String
         Dim TableName As String = "tblTeacherQualification"
         If UseMasterDatabase Then TableName += "Master"
-        Dim sSQL = "Select * from " & TableName & ""
-        Return sSQL
+        Return "Select * from " & TableName & ""
     End Function
 
     Public Async Function GetTeacherQualificationListAsync(ByVal IncludeArchive As Boolean,

@@ -98,20 +98,17 @@ Public Class TortenixFormProxy
     ''' <remarks>APi Call Uri: ‘TortenixForm/GetTortenixFormListAsync’, Verb: Get</remarks>
     Public Async Function GetTortenixFormListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of TortenixFormModel))
         Dim QueryString As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim ReplyContext As ServerModelListReplyContext(Of TortenixFormModel) = Await GetListAsync(Of TortenixFormModel)("TortenixForm/GetTortenixFormListAsync", QueryString, UseMaster).ConfigureAwait(False)
-        Return ReplyContext
+        Return Await GetListAsync(Of TortenixFormModel)("TortenixForm/GetTortenixFormListAsync", QueryString, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetTortenixFormAsync(TortenixForm As Guid, TortenixFormDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of TortenixFormModel))
         Dim QueryString As String = $"TortenixForm={TortenixForm}&TortenixFormDependantsMask={TortenixFormDependantsMask}"
-        Dim ReplyContext As ServerModelReplyContext(Of TortenixFormModel) = Await GetAsync(Of TortenixFormModel)("TortenixForm", QueryString, UseMaster).ConfigureAwait(False)
-        Return ReplyContext
+        Return Await GetAsync(Of TortenixFormModel)("TortenixForm", QueryString, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetTortenixFormTortenixFormCSSAsync(TortenixForm As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerObjectReplyContext(Of String))
         Dim QueryString As String = "TortenixForm=" & TortenixForm.ToString
-        Dim ReplyContext As ServerObjectReplyContext(Of String) = Await GetObjectAsync(Of String)("TortenixForm/GetTortenixFormTortenixFormCSSAsync", QueryString, UseMaster).ConfigureAwait(False)
-        Return ReplyContext
+        Return Await GetObjectAsync(Of String)("TortenixForm/GetTortenixFormTortenixFormCSSAsync", QueryString, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateTortenixFormAsync(TortenixFormModel As TortenixFormModel, Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
@@ -130,8 +127,7 @@ Public Class TortenixFormProxy
     Public Async Function GetTortenixFormToSyncAsync(LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncTortenixFormModel))
         Dim ValidateRC As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If (ValidateRC.Success) Then
-            Dim ReplyContext As ServerLKModelListReplyContext(Of syncTortenixFormModel) = Await GetToSyncAsync(Of syncTortenixFormModel)("TortenixForm", ValidateRC.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return ReplyContext
+            Return Await GetToSyncAsync(Of syncTortenixFormModel)("TortenixForm", ValidateRC.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim ReplyContext As New ServerLKModelListReplyContext(Of syncTortenixFormModel)
             ReplyContext.SetError(ValidateRC.ErrorContext, "")

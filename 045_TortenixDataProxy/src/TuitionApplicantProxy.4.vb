@@ -42,8 +42,7 @@ Partial Public Class TuitionApplicantProxy
         ' sync query.
         Dim validate As ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
         If validate.Success = True Then
-            Dim reply As ServerLKModelListReplyContext(Of syncTuitionApplicantModel) = Await Me.GetToSyncAsync(Of syncTuitionApplicantModel)("TuitionApplicant", validate.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return reply
+            Return Await Me.GetToSyncAsync(Of syncTuitionApplicantModel)("TuitionApplicant", validate.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         End If
         Dim cmd As New ServerLKModelListReplyContext(Of syncTuitionApplicantModel)
         ' The validation error is carried over, so callers see why the sync was skipped.
@@ -53,7 +52,6 @@ Partial Public Class TuitionApplicantProxy
     Public Async Function UpdateTuitionApplicantToSyncAsync(RecordInSync As Boolean, syncTuitionApplicantModel As syncTuitionApplicantModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
 
         ' A single record goes through the list method as a one-item list.
-        Dim reply As ServerReplyContext = Await UpdateTuitionApplicantListToSyncAsync(RecordInSync, New List(Of syncTuitionApplicantModel) From {syncTuitionApplicantModel}, UseMasterDatabase)
-        Return reply
+        Return Await UpdateTuitionApplicantListToSyncAsync(RecordInSync, New List(Of syncTuitionApplicantModel) From {syncTuitionApplicantModel}, UseMasterDatabase)
     End Function
 End Class

@@ -244,8 +244,7 @@ left join tblActivityPlan on tblActivityPlan.ActivityPlan=tblTuitionBilling.Acti
         'Create a connection string and query the data from the server
         Dim strQuery As String = String.Format("Package={0}", Package)
         'Read a list of items from the server
-        Dim objReply As ServerModelListReplyContext(Of TuitionBillingModel) = Await MyBase.GetListAsync(Of TuitionBillingModel)("TuitionBilling/GetTuitionBillingByPackageAsync", strQuery, UseMaster).ConfigureAwait(False)
-        Return objReply
+        Return Await MyBase.GetListAsync(Of TuitionBillingModel)("TuitionBilling/GetTuitionBillingByPackageAsync", strQuery, UseMaster).ConfigureAwait(False)
     End Function
 
 
@@ -253,8 +252,7 @@ left join tblActivityPlan on tblActivityPlan.ActivityPlan=tblTuitionBilling.Acti
         'Create a connection string and query the data from the server
         Dim strQuery As String = String.Format("ActivityPlan={0}", ActivityPlan)
         'Read a list of items from the server
-        Dim objReply As ServerModelListReplyContext(Of TuitionBillingModel) = Await MyBase.GetListAsync(Of TuitionBillingModel)("TuitionBilling/GetTuitionBillingByActivityPlanAsync", strQuery, UseMaster).ConfigureAwait(False)
-        Return objReply
+        Return Await MyBase.GetListAsync(Of TuitionBillingModel)("TuitionBilling/GetTuitionBillingByActivityPlanAsync", strQuery, UseMaster).ConfigureAwait(False)
     End Function
 
 
@@ -262,8 +260,7 @@ left join tblActivityPlan on tblActivityPlan.ActivityPlan=tblTuitionBilling.Acti
         'Create a connection string and query the data from the server
         Dim strQuery As String = String.Format("Debtor={0}", Debtor)
         'Read a list of items from the server
-        Dim objReply As ServerModelListReplyContext(Of TuitionBillingModel) = Await MyBase.GetListAsync(Of TuitionBillingModel)("TuitionBilling/GetTuitionBillingByDebtorAsync", strQuery, UseMaster).ConfigureAwait(False)
-        Return objReply
+        Return Await MyBase.GetListAsync(Of TuitionBillingModel)("TuitionBilling/GetTuitionBillingByDebtorAsync", strQuery, UseMaster).ConfigureAwait(False)
     End Function
 
 
@@ -271,8 +268,7 @@ left join tblActivityPlan on tblActivityPlan.ActivityPlan=tblTuitionBilling.Acti
         'Create a connection string and query the data from the server
         Dim strQuery As String = String.Format("Bursary1={0}", Bursary1)
         'Read a list of items from the server
-        Dim objReply As ServerModelListReplyContext(Of TuitionBillingModel) = Await MyBase.GetListAsync(Of TuitionBillingModel)("TuitionBilling/GetTuitionBillingByBursary1Async", strQuery, UseMaster).ConfigureAwait(False)
-        Return objReply
+        Return Await MyBase.GetListAsync(Of TuitionBillingModel)("TuitionBilling/GetTuitionBillingByBursary1Async", strQuery, UseMaster).ConfigureAwait(False)
     End Function
 
 
@@ -280,8 +276,7 @@ left join tblActivityPlan on tblActivityPlan.ActivityPlan=tblTuitionBilling.Acti
         'Create a connection string and query the data from the server
         Dim strQuery As String = String.Format("Bursary2={0}", Bursary2)
         'Read a list of items from the server
-        Dim objReply As ServerModelListReplyContext(Of TuitionBillingModel) = Await MyBase.GetListAsync(Of TuitionBillingModel)("TuitionBilling/GetTuitionBillingByBursary2Async", strQuery, UseMaster).ConfigureAwait(False)
-        Return objReply
+        Return Await MyBase.GetListAsync(Of TuitionBillingModel)("TuitionBilling/GetTuitionBillingByBursary2Async", strQuery, UseMaster).ConfigureAwait(False)
     End Function
 
 
@@ -289,8 +284,7 @@ left join tblActivityPlan on tblActivityPlan.ActivityPlan=tblTuitionBilling.Acti
         'Create a connection string and query the data from the server
         Dim strQuery As String = String.Format("Remission={0}", Remission)
         'Read a list of items from the server
-        Dim objReply As ServerModelListReplyContext(Of TuitionBillingModel) = Await MyBase.GetListAsync(Of TuitionBillingModel)("TuitionBilling/GetTuitionBillingByRemissionAsync", strQuery, UseMaster).ConfigureAwait(False)
-        Return objReply
+        Return Await MyBase.GetListAsync(Of TuitionBillingModel)("TuitionBilling/GetTuitionBillingByRemissionAsync", strQuery, UseMaster).ConfigureAwait(False)
     End Function
 
 
@@ -298,8 +292,7 @@ left join tblActivityPlan on tblActivityPlan.ActivityPlan=tblTuitionBilling.Acti
         'Create a connection string and query the data from the server
         Dim strQuery As String = String.Format("TuitionApplicant={0}", TuitionApplicant)
         'Read a list of items from the server
-        Dim objReply As ServerModelListReplyContext(Of TuitionBillingModel) = Await MyBase.GetListAsync(Of TuitionBillingModel)("TuitionBilling/GetTuitionBillingByTuitionApplicantAsync", strQuery, UseMaster).ConfigureAwait(False)
-        Return objReply
+        Return Await MyBase.GetListAsync(Of TuitionBillingModel)("TuitionBilling/GetTuitionBillingByTuitionApplicantAsync", strQuery, UseMaster).ConfigureAwait(False)
     End Function
 
 
@@ -307,8 +300,7 @@ left join tblActivityPlan on tblActivityPlan.ActivityPlan=tblTuitionBilling.Acti
         'Create a connection string and query the data from the server
         Dim strQuery As String = String.Format("ActivityRate={0}", ActivityRate)
         'Read a list of items from the server
-        Dim objReply As ServerModelListReplyContext(Of TuitionBillingModel) = Await MyBase.GetListAsync(Of TuitionBillingModel)("TuitionBilling/GetTuitionBillingByActivityRateAsync", strQuery, UseMaster).ConfigureAwait(False)
-        Return objReply
+        Return Await MyBase.GetListAsync(Of TuitionBillingModel)("TuitionBilling/GetTuitionBillingByActivityRateAsync", strQuery, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateTuitionBillingAsync(ByVal TuitionBillingModel As TuitionBillingModel, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerReplyContext)

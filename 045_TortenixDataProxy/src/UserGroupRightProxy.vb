@@ -203,8 +203,7 @@ Public Class UserGroupRightProxy
 #Region "UpdateToSyncAsync"
 
     Public Async Function UpdateUserGroupRightToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncUserGroupRightModel As syncUserGroupRightModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
-        Dim cmd = Await Me.UpdateUserGroupRightListToSyncAsync(RecordInSync, New List(Of syncUserGroupRightModel) From {syncUserGroupRightModel}, UseMasterDatabase)
-        Return cmd
+        Return Await Me.UpdateUserGroupRightListToSyncAsync(RecordInSync, New List(Of syncUserGroupRightModel) From {syncUserGroupRightModel}, UseMasterDatabase)
     End Function
 
 #End Region

@@ -104,14 +104,12 @@ Public Class VATCodeProxy
 
     Public Async Function GetVATCodeListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of VATCodeModel))
         Dim vParameterList As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim vReply As ServerModelListReplyContext(Of VATCodeModel) = Await GetListAsync(Of VATCodeModel)("VATCode/GetVATCodeListAsync", vParameterList, UseMaster).ConfigureAwait(False)
-        Return vReply
+        Return Await GetListAsync(Of VATCodeModel)("VATCode/GetVATCodeListAsync", vParameterList, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVATCodeAsync(VATCode As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of VATCodeModel))
         Dim vParameterList As String = $"VATCode={VATCode}"
-        Dim vReply As ServerModelReplyContext(Of VATCodeModel) = Await GetAsync(Of VATCodeModel)("VATCode", vParameterList, UseMaster).ConfigureAwait(False)
-        Return vReply
+        Return Await GetAsync(Of VATCodeModel)("VATCode", vParameterList, UseMaster).ConfigureAwait(False)
     End Function
 
 
@@ -126,8 +124,7 @@ Public Class VATCodeProxy
     Public Async Function GetVATCodeToSyncAsync(LastSyncDateTime As DateTime, Offset As Integer, Take As Integer, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncVATCodeModel))
         Dim vValidateReply As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If vValidateReply.Success = True Then
-            Dim vReply As ServerLKModelListReplyContext(Of syncVATCodeModel) = Await GetToSyncAsync(Of syncVATCodeModel)("VATCode", vValidateReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return vReply
+            Return Await GetToSyncAsync(Of syncVATCodeModel)("VATCode", vValidateReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim vReply As New ServerLKModelListReplyContext(Of syncVATCodeModel)
             vReply.SetError(vValidateReply.ErrorContext, "")
@@ -138,8 +135,7 @@ Public Class VATCodeProxy
     Public Async Function UpdateVATCodeToSyncAsync(RecordInSync As Boolean, syncVATCodeModel As syncVATCodeModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         Dim vModelList As List(Of syncVATCodeModel) = New List(Of syncVATCodeModel)
         vModelList.Add(syncVATCodeModel)
-        Dim vReply As ServerReplyContext = Await UpdateVATCodeListToSyncAsync(RecordInSync, vModelList, UseMasterDatabase)
-        Return vReply
+        Return Await UpdateVATCodeListToSyncAsync(RecordInSync, vModelList, UseMasterDatabase)
     End Function
 
 

@@ -38,8 +38,7 @@ Partial Public Class VisionAssignmentProxy
         ' query runs and its error is returned instead.
         Dim vdd As ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
         If vdd.Success Then
-            Dim vdr As ServerLKModelListReplyContext(Of syncVisionAssignmentModel) = Await Me.GetToSyncAsync(Of syncVisionAssignmentModel)("VisionAssignment", vdd.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return vdr
+            Return Await Me.GetToSyncAsync(Of syncVisionAssignmentModel)("VisionAssignment", vdd.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim vdr As New ServerLKModelListReplyContext(Of syncVisionAssignmentModel)
             vdr.SetError(vdd.ErrorContext, "")
@@ -49,8 +48,7 @@ Partial Public Class VisionAssignmentProxy
 
     Public Async Function UpdateVisionAssignmentToSyncAsync(RecordInSync As Boolean, syncVisionAssignmentModel As syncVisionAssignmentModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         ' The single record goes through the list method as a one-item list.
-        Dim vr As ServerReplyContext = Await Me.UpdateVisionAssignmentListToSyncAsync(RecordInSync, New List(Of syncVisionAssignmentModel) From {syncVisionAssignmentModel}, UseMasterDatabase)
-        Return vr
+        Return Await Me.UpdateVisionAssignmentListToSyncAsync(RecordInSync, New List(Of syncVisionAssignmentModel) From {syncVisionAssignmentModel}, UseMasterDatabase)
     End Function
 
 End Class

@@ -135,32 +135,27 @@ Public Class VisionObservationCategoryResponseProxy
 
     Public Async Function GetVisionObservationCategoryResponseListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionObservationCategoryResponseModel))
         Dim Params = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim ListResults = Await GetListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseListAsync", Params, UseMaster).ConfigureAwait(False)
-        Return ListResults
+        Return Await GetListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseListAsync", Params, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionObservationCategoryResponseAsync(VisionObservationCategoryResponse As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of VisionObservationCategoryResponseModel))
         Dim Params = $"VisionObservationCategoryResponse={VisionObservationCategoryResponse}"
-        Dim ItemResults = Await GetAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse", Params, UseMaster).ConfigureAwait(False)
-        Return ItemResults
+        Return Await GetAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse", Params, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionObservationCategoryResponseByVisionObservationSectionResponseAsync(VisionObservationSectionResponse As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionObservationCategoryResponseModel))
         Dim Params = $"VisionObservationSectionResponse={VisionObservationSectionResponse}"
-        Dim ListResults = Await GetListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseByVisionObservationSectionResponseAsync", Params, UseMaster).ConfigureAwait(False)
-        Return ListResults
+        Return Await GetListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseByVisionObservationSectionResponseAsync", Params, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionObservationCategoryResponseByVisionObservationCategoryAsync(VisionObservationCategory As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionObservationCategoryResponseModel))
         Dim Params = $"VisionObservationCategory={VisionObservationCategory}"
-        Dim ListResults = Await GetListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseByVisionObservationCategoryAsync", Params, UseMaster).ConfigureAwait(False)
-        Return ListResults
+        Return Await GetListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseByVisionObservationCategoryAsync", Params, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionObservationCategoryResponseByVisionObservationSectionResponseVisionObservationCategoryAsync(VisionObservationSectionResponse As Guid, VisionObservationCategory As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionObservationCategoryResponseModel))
         Dim Params = $"VisionObservationSectionResponse={VisionObservationSectionResponse}&VisionObservationCategory={VisionObservationCategory}"
-        Dim ListResults = Await GetListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseByVisionObservationSectionResponseVisionObservationCategoryAsync", Params, UseMaster).ConfigureAwait(False)
-        Return ListResults
+        Return Await GetListAsync(Of VisionObservationCategoryResponseModel)("VisionObservationCategoryResponse/GetVisionObservationCategoryResponseByVisionObservationSectionResponseVisionObservationCategoryAsync", Params, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateVisionObservationCategoryResponseAsync(VisionObservationCategoryResponseModel As VisionObservationCategoryResponseModel, Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)

@@ -93,8 +93,7 @@ Public Class VisionObservationProxy
       If UseMasterDatabase Then
         sys &= "Master"
       End If
-      Dim SQL As String = "Select * from " & sys & ""
-      Return SQL
+      Return "Select * from " & sys & ""
     End Function
 #End Region
 #Region "Server methods"

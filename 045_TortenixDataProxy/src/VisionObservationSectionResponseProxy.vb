@@ -168,26 +168,22 @@ Public Class VisionObservationSectionResponseProxy
         ' Query values use default formatting: the Boolean becomes True or False and Offset/Take
         ' page through the list.
         Dim args As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim cmdResponse As ServerModelListReplyContext(Of VisionObservationSectionResponseModel) = Await GetListAsync(Of VisionObservationSectionResponseModel)("VisionObservationSectionResponse/GetVisionObservationSectionResponseListAsync", args, UseMaster).ConfigureAwait(False)
-        Return cmdResponse
+        Return Await GetListAsync(Of VisionObservationSectionResponseModel)("VisionObservationSectionResponse/GetVisionObservationSectionResponseListAsync", args, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionObservationSectionResponseAsync(ByVal VisionObservationSectionResponse As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of VisionObservationSectionResponseModel))
         Dim args As String = String.Format("VisionObservationSectionResponse={0}", VisionObservationSectionResponse)
-        Dim cmdResponse As ServerModelReplyContext(Of VisionObservationSectionResponseModel) = Await GetAsync(Of VisionObservationSectionResponseModel)("VisionObservationSectionResponse", args, UseMaster).ConfigureAwait(False)
-        Return cmdResponse
+        Return Await GetAsync(Of VisionObservationSectionResponseModel)("VisionObservationSectionResponse", args, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionObservationSectionResponseByVisionAssignmentItemAsync(ByVal VisionAssignmentItem As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionObservationSectionResponseModel))
         Dim args As String = String.Format("VisionAssignmentItem={0}", VisionAssignmentItem)
-        Dim cmdResponse As ServerModelListReplyContext(Of VisionObservationSectionResponseModel) = Await GetListAsync(Of VisionObservationSectionResponseModel)("VisionObservationSectionResponse/GetVisionObservationSectionResponseByVisionAssignmentItemAsync", args, UseMaster).ConfigureAwait(False)
-        Return cmdResponse
+        Return Await GetListAsync(Of VisionObservationSectionResponseModel)("VisionObservationSectionResponse/GetVisionObservationSectionResponseByVisionAssignmentItemAsync", args, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function GetVisionObservationSectionResponseByVisionObservationSectionAsync(ByVal VisionObservationSection As Guid, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of VisionObservationSectionResponseModel))
         Dim args As String = String.Format("VisionObservationSection={0}", VisionObservationSection)
-        Dim cmdResponse As ServerModelListReplyContext(Of VisionObservationSectionResponseModel) = Await GetListAsync(Of VisionObservationSectionResponseModel)("VisionObservationSectionResponse/GetVisionObservationSectionResponseByVisionObservationSectionAsync", args, UseMaster).ConfigureAwait(False)
-        Return cmdResponse
+        Return Await GetListAsync(Of VisionObservationSectionResponseModel)("VisionObservationSectionResponse/GetVisionObservationSectionResponseByVisionObservationSectionAsync", args, UseMaster).ConfigureAwait(False)
     End Function
 
 #End Region
@@ -230,8 +226,7 @@ Public Class VisionObservationSectionResponseProxy
         If Validate.Success = True Then
             ' The table is validated first so that sync reads are told whether the local copy was
             ' just rebuilt.
-            Dim T As ServerLKModelListReplyContext(Of syncVisionObservationSectionResponseModel) = Await GetToSyncAsync(Of syncVisionObservationSectionResponseModel)("VisionObservationSectionResponse", Validate.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return T
+            Return Await GetToSyncAsync(Of syncVisionObservationSectionResponseModel)("VisionObservationSectionResponse", Validate.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         End If
         Dim s As New ServerLKModelListReplyContext(Of syncVisionObservationSectionResponseModel)
         ' Validation failed, so no web call is made and the reply carries the validation error.
@@ -241,8 +236,7 @@ Public Class VisionObservationSectionResponseProxy
 
     Public Async Function UpdateVisionObservationSectionResponseToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncVisionObservationSectionResponseModel As syncVisionObservationSectionResponseModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         ' Wraps the single model in a list so it follows the same upsert path as a batch.
-        Dim T As ServerReplyContext = Await UpdateVisionObservationSectionResponseListToSyncAsync(RecordInSync, New List(Of syncVisionObservationSectionResponseModel) From {syncVisionObservationSectionResponseModel}, UseMasterDatabase)
-        Return T
+        Return Await UpdateVisionObservationSectionResponseListToSyncAsync(RecordInSync, New List(Of syncVisionObservationSectionResponseModel) From {syncVisionObservationSectionResponseModel}, UseMasterDatabase)
     End Function
 
     ''' <summary>

@@ -134,8 +134,7 @@ Public Class VisionPeriodProxy
         Dim rc As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean)
         rc = Me.ValidateLocalTable(UseMasterDatabase)
         If rc.Success Then
-            Dim RetVal = Await Me.GetToSyncAsync(Of Tortenix.Models.syncVisionPeriodModel)("VisionPeriod", rc.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return RetVal
+            Return Await Me.GetToSyncAsync(Of Tortenix.Models.syncVisionPeriodModel)("VisionPeriod", rc.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim ret1 As New Tortenix.Models.ServerLKModelListReplyContext(Of Tortenix.Models.syncVisionPeriodModel)
             ret1.SetError(rc.ErrorContext, "")

@@ -126,8 +126,7 @@ Public Sub New()
     Return Await GetToSyncAsync(Of syncVisionWorkflowModel)("VisionWorkflow", rc.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
   End Function
   Public Async Function UpdateVisionWorkflowToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncVisionWorkflowModel As syncVisionWorkflowModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
-    Dim rc As ServerReplyContext = Await UpdateVisionWorkflowListToSyncAsync(RecordInSync, New List(Of syncVisionWorkflowModel) From {syncVisionWorkflowModel}, UseMasterDatabase)
-    Return rc
+    Return Await UpdateVisionWorkflowListToSyncAsync(RecordInSync, New List(Of syncVisionWorkflowModel) From {syncVisionWorkflowModel}, UseMasterDatabase)
   End Function
   Public Async Function UpdateVisionWorkflowListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncVisionWorkflowModels As List(Of syncVisionWorkflowModel), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
 
