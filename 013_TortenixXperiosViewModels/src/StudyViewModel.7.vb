@@ -320,7 +320,7 @@ Partial Public Class StudyViewModel
     Public ReadOnly Property ServiceType_Area() As Guid?
         Get
             If Bootstrapper.IsDesignMode Then
-                Return New System.Guid(CType("00000000-0000-0000-0000-000000000000", String))
+                Return New System.Guid("00000000-0000-0000-0000-000000000000")
             Else
                 ' Nothing when no service type is selected. ServiceType_Area_Visible relies on
                 ' this to hide the field in ViewMode.
@@ -943,9 +943,7 @@ Partial Public Class StudyViewModel
         ' The member grid shows pupil, debtor and finance columns but hides activity description
         ' and type, because every row belongs to this one study.
         Me.StudyMemberViewModelCollection = New PupilActivityViewModelCollection(Me, Me, True) With {.ShowActivityDscInGrid = False, .ShowActivityTypeInGrid = False, .ShowFinanceInGrid = True, .ShowPupilDetailsInGrid = True, .ShowPupil = True, .ShowDebtor = True}
-        ' The ledger constructor takes IUpdateableViewModel, so this view model is cast to that
-        ' interface for both owner arguments.
-        Me.ContactLedgerViewModelCollection = New ContactLedgerViewModelCollection(CType(Me, IUpdateableViewModel), CType(Me, IUpdateableViewModel), False)
+        Me.ContactLedgerViewModelCollection = New ContactLedgerViewModelCollection(Me, Me, False)
         Me.ContactActivityViewModelCollection = New ContactActivityViewModelCollection(Me, Me, False)
         Me.DiaryViewModelCollection = New DiaryViewModelCollection(Me, Me, False)
 

@@ -141,8 +141,7 @@ Public Class VisionObservationCategoryProxy
     Public Async Function SelectByVisionObservationSectionAsync(VisionObservationSection As Guid, VisionObservationSectionResponse As Guid) As Task(Of ServerModelListReplyContext(Of VisionObservationCategory_SelectByVisionObservationSectionModel))
         Dim Parameters As String = $"VisionObservationSection={VisionObservationSection}&VisionObservationSectionResponse={VisionObservationSectionResponse}"
 
-        Dim Result = Await GetModelListAsync(Of VisionObservationCategory_SelectByVisionObservationSectionModel)("VisionObservationCategory/SelectByVisionObservationSection", Parameters).ConfigureAwait(False)
-        Return Result
+        Return Await GetModelListAsync(Of VisionObservationCategory_SelectByVisionObservationSectionModel)("VisionObservationCategory/SelectByVisionObservationSection", Parameters).ConfigureAwait(False)
     End Function
 
 
@@ -581,7 +580,7 @@ Public Class VisionObservationCategoryProxy
             If Result.Success Then
                 ' Only the models that were actually sent have their changes accepted.
                 For Each m As VisionObservationCategoryModel In sList
-                    CType(m, BaseModel).AcceptAllChanges()
+                    m.AcceptAllChanges()
                 Next
             End If
         Else

@@ -132,8 +132,7 @@ Public Class CardScheduleProxy
         If UseMasterDatabase Then
             strTableName = String.Concat(strTableName, "Master")
         End If
-        Dim strSQL As String = String.Concat("Select * from ", strTableName, "")
-        Return strSQL
+        Return String.Concat("Select * from ", strTableName, "")
     End Function
 
     'Deals with the webService Calls
@@ -197,8 +196,7 @@ Public Class CardScheduleProxy
     Public Async Function GetCardScheduleToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncCardScheduleModel))
         Dim LocalTable As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If LocalTable.Success Then
-            Dim listContext As ServerLKModelListReplyContext(Of syncCardScheduleModel) = Await GetToSyncAsync(Of syncCardScheduleModel)("CardSchedule", LocalTable.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return listContext
+            Return Await GetToSyncAsync(Of syncCardScheduleModel)("CardSchedule", LocalTable.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim listContext As New ServerLKModelListReplyContext(Of syncCardScheduleModel)
             listContext.SetError(LocalTable.ErrorContext, "")
@@ -208,8 +206,7 @@ Public Class CardScheduleProxy
 
 
     Public Async Function UpdateCardScheduleToSyncAsync(RecordInSync As Boolean, syncCardScheduleModel As syncCardScheduleModel, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
-        Dim response As ServerReplyContext = Await UpdateCardScheduleListToSyncAsync(RecordInSync, New List(Of syncCardScheduleModel) From {syncCardScheduleModel}, UseMasterDatabase)
-        Return response
+        Return Await UpdateCardScheduleListToSyncAsync(RecordInSync, New List(Of syncCardScheduleModel) From {syncCardScheduleModel}, UseMasterDatabase)
     End Function
 
     Public Async Function UpdateCardScheduleListToSyncAsync(RecordInSync As Boolean, syncCardScheduleModels As List(Of syncCardScheduleModel), Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
@@ -272,7 +269,7 @@ Public Class CardScheduleProxy
                             cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
                         Else
                             cmdUpdate.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
-                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", CType(syncCardScheduleModel, BaseModel).LastSyncDateTime))
+                            cmdUpdate.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncCardScheduleModel.LastSyncDateTime))
                         End If
                         Dim rc = Await cmdUpdate.ExecuteNonQueryAsync()
                     Catch ex As Exception
@@ -301,7 +298,7 @@ Public Class CardScheduleProxy
                             cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
                         Else
                             cmdInsert.Parameters.AddWithValue("@ModifiedDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", System.DateTime.Now))
-                            cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", CType(syncCardScheduleModel, BaseModel).LastSyncDateTime))
+                            cmdInsert.Parameters.AddWithValue("@LastSyncDateTime", String.Format("{0:yyyy-MM-dd HH:mm}", syncCardScheduleModel.LastSyncDateTime))
                         End If
                         Dim rc = Await cmdInsert.ExecuteNonQueryAsync()
                     Catch ex As Exception

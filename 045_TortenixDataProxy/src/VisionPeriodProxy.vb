@@ -121,7 +121,7 @@ Public Class VisionPeriodProxy
     Public Async Function UpdateVisionPeriodAsync(VisionPeriodModel As VisionPeriodModel, Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim result = Await Me.UpdateAsync(Of VisionPeriodModel)("VisionPeriod", VisionPeriodModel, UseMaster).ConfigureAwait(False)
         If result.Success Then
-            CType(VisionPeriodModel, Tortenix.Xperios.Core.BaseModel).AcceptAllChanges()
+            VisionPeriodModel.AcceptAllChanges()
         End If
         Return result
     End Function
@@ -134,8 +134,7 @@ Public Class VisionPeriodProxy
         Dim rc As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean)
         rc = Me.ValidateLocalTable(UseMasterDatabase)
         If rc.Success Then
-            Dim RetVal = Await Me.GetToSyncAsync(Of Tortenix.Models.syncVisionPeriodModel)("VisionPeriod", rc.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
-            Return RetVal
+            Return Await Me.GetToSyncAsync(Of Tortenix.Models.syncVisionPeriodModel)("VisionPeriod", rc.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
             Dim ret1 As New Tortenix.Models.ServerLKModelListReplyContext(Of Tortenix.Models.syncVisionPeriodModel)
             ret1.SetError(rc.ErrorContext, "")

@@ -52,11 +52,11 @@ Partial Public Class EventViewModel
             LedgerCode = AvailableLedgerCodeLK(0).ID
             ' Only service types with ServiceTypeCategory 2 count, the same rule OKToSave
             ' enforces.
-            If AvailableServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = 2).Count = 0 Then
+            If AvailableServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategoryEnum.Events).Count = 0 Then
                 DisplayErrorMessage("Add New Event", "Before adding new Events you must first create at least one Service Type with an Event Category")
                 Return False
             Else
-                ServiceType = AvailableServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = 2).FirstOrDefault.ID
+                ServiceType = AvailableServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategoryEnum.Events).FirstOrDefault.ID
                 If AvailableVATCodeLK.Count = 0 Then
                     DisplayErrorMessage("Add New Event", "Before adding new Events you must first create at least one VAT Code")
                     Return False
@@ -81,7 +81,7 @@ Partial Public Class EventViewModel
         Dim oReply As New CommandReplyContext(True)
         ' In Visual Basic a Nothing string equals "", so a missing name fails here too.
         If EventDsc = "" Then oReply.SetError("Save Event", "Please assign the Event a name", "")
-        If Not (ServiceType_ServiceTypeCategory = 2) Then oReply.SetError("Save Event", "Please select a Service Type with an Event Category Type", "")
+        If Not (ServiceType_ServiceTypeCategory = ServiceTypeCategoryEnum.Events) Then oReply.SetError("Save Event", "Please select a Service Type with an Event Category Type", "")
         ' An equal start and end date is allowed; only an end before the start is rejected.
         If EndDate < StartDate Then oReply.SetError("Save Event", "Please ensure the Event date range is correct", "")
         Return oReply
@@ -91,7 +91,7 @@ Partial Public Class EventViewModel
         ' The base call fills ToolBarItems and its return value is unused. The append order sets
         ' the order of the tools: base tools, then delegate tools, then finance tools.
         MyBase.DefineMenuToolBar()
-        Dim oDelegateItems As List(Of ToolBarItem) = DirectCast(EventDelegateViewModelCollection, PupilActivityViewModelCollection).DefineMenuToolBar()
+        Dim oDelegateItems As List(Of ToolBarItem) = EventDelegateViewModelCollection.DefineMenuToolBar()
         ToolBarItems.Append(oDelegateItems)
         ' ShowToolBarTool is passed as the callback, so the visibility of the finance tools is
         ' still decided by this class.
@@ -137,7 +137,7 @@ Partial Public Class EventViewModel
             End If
             If Not bShow.HasValue Then
                 If SelectedTabIndex = 1 Then
-                    bShow = DirectCast(EventDelegateViewModelCollection, PupilActivityViewModelCollection).ShowToolBarTool(ToolBarItemKey)
+                    bShow = EventDelegateViewModelCollection.ShowToolBarTool(ToolBarItemKey)
                     If Not bShow.HasValue Then
                         ' Finance tools need a current delegate with an invoice or a deposit
                         ' invoice, and the inner list on its tab 1. Any other case hides them

@@ -46,14 +46,14 @@ Partial Public Class StudyViewModel
         StudyStatus = "L"
         ' A new study is refused unless some service type has category 9. Returning False stops
         ' the add and shows the message instead.
-        If AvailableServiceTypeLK.Where(Function(x As LKServiceTypeViewModel) x.ServiceTypeCategory = 9).Count = 0 Then
+        If AvailableServiceTypeLK.Where(Function(x As LKServiceTypeViewModel) x.ServiceTypeCategory = ServiceTypeCategoryEnum.Study).Count = 0 Then
             DisplayErrorMessage("Add New Study", "Before adding new Studies you must first create at least one Service Type with an Study Category")
             Return False
         Else
             ' FirstOrDefault cannot return Nothing here because the check above found at least one
             ' match. The default is the first category 9 type in list order, so reordering the
             ' list changes the default.
-            ServiceType = AvailableServiceTypeLK.Where(Function(x As LKServiceTypeViewModel) x.ServiceTypeCategory = 9).FirstOrDefault.ID
+            ServiceType = AvailableServiceTypeLK.Where(Function(x As LKServiceTypeViewModel) x.ServiceTypeCategory = ServiceTypeCategoryEnum.Study).FirstOrDefault.ID
             Task.Run(Async Function()
                          StudyMemberViewModelCollection.Modified = False
                      End Function)
@@ -71,7 +71,7 @@ Partial Public Class StudyViewModel
         If StudyDsc = "" Then Result.SetError("Save Study", "Please assign the Study a name")
         ' Category 9 is the same value tested in SetDefaults and GetAvailableLK. Keep all three in
         ' step if the category changes.
-        If Me.ServiceType_ServiceTypeCategory <> 9 Then Result.SetError("Save Study", "Please select a Service Type with an Study Category Type")
+        If Me.ServiceType_ServiceTypeCategory <> ServiceTypeCategoryEnum.Study Then Result.SetError("Save Study", "Please select a Service Type with an Study Category Type")
         ' Equal start and end dates pass, so a one-day study is allowed. Only an end date strictly
         ' before the start date is rejected.
         If EndDate < StartDate Then Result.SetError("Save Study", "Please ensure the Study date range is correct")
@@ -130,7 +130,7 @@ Partial Public Class StudyViewModel
         If GetType(ListType) Is GetType(LKServiceTypeViewModel) AndAlso ServiceTypeLK IsNot Nothing Then
             ' Where is evaluated lazily. The filter runs each time the result is enumerated, so it
             ' reflects ServiceTypeLK at that moment, not when this method was called.
-            Return ServiceTypeLK.Where(Function(LK) LK.ServiceTypeCategory = 9)
+            Return ServiceTypeLK.Where(Function(LK) LK.ServiceTypeCategory = ServiceTypeCategoryEnum.Study)
         Else
             Return Nothing
         End If
@@ -197,9 +197,7 @@ Partial Public Class StudyViewModel
                                                .ButtonPath = "M7.4590003,10.145014L8.3750002,11.922015 2.0000221,15.206005 2.0000221,23.359027 16.000022,30.571022 30.000009,23.359034 30.000009,15.206014 24.530032,12.389012 25.446029,10.611011 31.458003,13.708013C31.791002,13.879013,31.999999,14.223014,31.999999,14.597014L31.999999,15.145019 32.000022,23.968035C32.000022,24.342027,31.790977,24.686021,31.45803,24.857011L16.45803,32.584997C16.313987,32.659 16.157005,32.696018 16.000022,32.696018 15.842979,32.696018 15.685996,32.659 15.542014,32.584997L0.54201425,24.857011C0.20900649,24.686021,2.2117556E-05,24.342027,2.2411597E-05,23.968035L2.2411597E-05,23.42002 0,14.597016C1.4489888E-07,14.223016,0.20900014,13.879016,0.54200012,13.708016z M16,2.3674402L11.037107,6.9993229 13.500054,6.9993229C14.053042,6.9993229,14.500033,7.4463115,14.500033,7.9992976L14.500033,16.999069 17.499969,16.999069 17.499969,7.9992976C17.499969,7.4463115,17.946958,6.9993229,18.499946,6.9993229L20.962894,6.9993229z M16,0C16.245244,0,16.490489,0.08949852,16.682985,0.26849365L24.182824,7.2683158C24.481818,7.5483088 24.580815,7.9832978 24.430818,8.3662882 24.278821,8.7482786 23.910831,8.9992719 23.499839,8.9992719L19.499925,8.9992719 19.499925,17.999044C19.499925,18.55203,19.052934,18.999019,18.499946,18.999018L13.500054,18.999018C12.947066,18.999019,12.500076,18.55203,12.500076,17.999044L12.500076,8.9992719 8.5001614,8.9992719C8.0891706,8.9992719 7.7211787,8.7482786 7.5691816,8.3662882 7.4191849,7.9832978 7.5181829,7.5483088 7.8171765,7.2683158L15.317015,0.26849365C15.509511,0.08949852,15.754755,0,16,0z",
                                                .ToolBarItemVisibleAction = Function() Me.ShowToolBarTool("PublishStudy")})
 
-        ' CType needs the member collection to be a PupilActivityViewModelCollection or derived
-        ' from it. Any other type throws at run time while the toolbar is being built.
-        Dim StudyMembers As List(Of ToolBarItem) = CType(StudyMemberViewModelCollection, PupilActivityViewModelCollection).DefineMenuToolBar()
+        Dim StudyMembers As List(Of ToolBarItem) = StudyMemberViewModelCollection.DefineMenuToolBar()
         ToolBarItems.Append(StudyMembers)
         ' Passing ShowToolBarTool makes the finance buttons use the same visibility rule as the
         ' study's own buttons.
