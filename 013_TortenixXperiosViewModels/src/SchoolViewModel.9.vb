@@ -6,7 +6,7 @@ Partial Public Class SchoolViewModel
     Implements IContactTypeViewModel
     Implements IActivityClientViewModel
 
-    Public Async Function UpdateLKDataAsync(SchoolProxy As SchoolProxy) As Task  ' additional parameter with SchoolCategory,Prospectus, FinancialCode  
+    Public Async Function UpdateLKDataAsync(SchoolProxy As SchoolProxy) As Task
         ' Added or edited records are checked before deletion, so only one request is sent per
         ' call; an unchanged record sends nothing.
         If Me.ItemModel.WasAddedOrModified Then

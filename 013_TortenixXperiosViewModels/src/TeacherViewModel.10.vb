@@ -18,7 +18,7 @@ Partial Public Class TeacherViewModel
 
         ' Deleted records skip all contract checks.
         If ItemModel.IsDeleted() Then Return ReplyContext
-        'For VTS-1115 save ITT Trainee details
+        'Save ITT Trainee details
         If TeacherContractViewModelCollection IsNot Nothing Then
             ' The collection is Nothing until contracts are loaded, and then contract checks are
             ' skipped. A failing reply is returned unchanged.

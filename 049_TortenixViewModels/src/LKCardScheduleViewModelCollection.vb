@@ -87,7 +87,6 @@ Public Class LKCardScheduleViewModelCollection
 
 #End Region
 
-    '5.16.8.3 SV-1220
     Public Sub SetSelected(ByVal Index As Integer)
         If Index = -1 Then
             ' -1 selects the first shown, non-archived entry, or Nothing if there is none.
