@@ -88,6 +88,6 @@ Public Class ResourceRepairs
         End If
     End Sub
     Public Function RepairerLookup(IncludeArchive As Boolean) As List(Of dtoRepairerLookup)
-        Return New List(Of dtoRepairerLookup)(Client.RepairerLK(ConnectionKey))
+        Return (From R In Client.RepairerLK(ConnectionKey) Where IncludeArchive OrElse R.Archive = False).ToList
     End Function
 End Class

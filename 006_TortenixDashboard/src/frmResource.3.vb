@@ -296,7 +296,7 @@ Partial Public Class frmResource
         Using oResourceRepairer As New ResourceRepairs(Common.ConnectionKey)
             ' This runs only when the combo has rows, and it assumes the fresh lookup also returns
             ' at least one item.
-            If cbxRepairer.Rows.Count > 0 Then cbxRepairer.Value = oResourceRepairer.RepairerLookup(False).Item(0).ID
+            If cbxRepairer.Rows.Count > 0 Then cbxRepairer.Value = oResourceRepairer.RepairerLookup(Common.IncludeArchive).Item(0).ID
         End Using
         ' Set to unspecified if the value is Guid.Empty
         If CType(cbxResourceType.Value, Guid) = Guid.Empty Then

@@ -178,4 +178,29 @@ Public Class V4FormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The resource card's repairer combo (ComboLookup.LookupRepairer): an archived repairer is
+    ''' offered only while the console shows the archive.
+    ''' </summary>
+    <Fact>
+    Public Sub RepairerCombo_OffersArchivedRepairersOnlyWhenTheArchiveIsShown()
+        Dim Services As New DataServices
+        Services.Answers("RepairerLK") = Function(Args) New List(Of dtoRepairerLookup) From {New dtoRepairerLookup With {.ID = Guid.NewGuid, .ContactName = "Hill Pianos"},
+                                                                                             New dtoRepairerLookup With {.ID = Guid.NewGuid, .ContactName = "Old Strings", .Archive = True}}
+        Dim WasArchive = Common.IncludeArchive
+        Using Session As V4FormSession = OpenSession(90419, "Resource", "Resources"), Combo As New Infragistics.Win.UltraWinGrid.UltraCombo
+            Services.HostIn(Session, ("ResourceRepairs", "Education"))
+            Try
+                Common.IncludeArchive = False
+                Tortenix.Dashboard.ComboLookup.LookupRepairer(Combo)
+                Assert.Equal({"Hill Pianos"}, Combo.Rows.Select(Function(R) R.Cells("ContactName").Text))
+                Common.IncludeArchive = True
+                Tortenix.Dashboard.ComboLookup.LookupRepairer(Combo)
+                Assert.Equal({"Hill Pianos", "Old Strings"}, Combo.Rows.Select(Function(R) R.Cells("ContactName").Text))
+            Finally
+                Common.IncludeArchive = WasArchive
+            End Try
+        End Using
+    End Sub
+
 End Class
