@@ -83,6 +83,19 @@ Public Class SelfTrackingTests
         Assert.True(Copy.ChangeTracker.ChangeTrackingEnabled)
     End Sub
 
+    ' Where a record links to the same parent type more than once, AddEntityToCollection puts a child into
+    ' the link its key names, and leaves the child's other links as they were.
+    <Fact>
+    Public Sub AddEntityToCollectionUsesTheLinkTheChildsKeyNames()
+        Dim Assessment As New tblAssessment
+        Dim OtherAssessment As Guid = Guid.NewGuid
+        Dim Activity As New tblTeacherActivity With {.FromAssessment = OtherAssessment, .ToAssessment = Assessment.Assessment}
+        Assert.True(Assessment.AddEntityToCollection(Activity))
+        Assert.Contains(Activity, Assessment.tblTeacherActivityByToAssessment)
+        Assert.Empty(Assessment.tblTeacherActivityByFromAssessment)
+        Assert.Equal(OtherAssessment, Activity.FromAssessment)
+    End Sub
+
     ' A lookup list from the server is filtered on the client, as the V4 screens do to hide archived rows.
     <Fact>
     Public Sub LookupListFiltersArchivedRows()

@@ -746,7 +746,12 @@ Public Class tblAssessment
                 tblPupilProvisions.Add(Entity)
                 Return True
             Case GetType(tblTeacherActivity)
-                tblTeacherActivityByFromAssessment.Add(Entity)
+                Dim activity = DirectCast(Entity, tblTeacherActivity)
+                If Object.Equals(activity.ToAssessment, _assessment) AndAlso Not Object.Equals(activity.FromAssessment, _assessment) Then
+                    tblTeacherActivityByToAssessment.Add(activity)
+                Else
+                    tblTeacherActivityByFromAssessment.Add(activity)
+                End If
                 Return True
             Case GetType(tblTeacherActivity)
                 tblTeacherActivityByToAssessment.Add(Entity)
