@@ -94,6 +94,12 @@ Public Class SelfTrackingTests
         Assert.Contains(Activity, Assessment.tblTeacherActivityByToAssessment)
         Assert.Empty(Assessment.tblTeacherActivityByFromAssessment)
         Assert.Equal(OtherAssessment, Activity.FromAssessment)
+
+        Dim Expense As New tblExpense
+        Dim Accounting As New tblParameterAccounting With {.BankInterestReceivedExp = Expense.Expense}
+        Assert.True(Expense.AddEntityToCollection(Accounting))
+        Assert.Contains(Accounting, Expense.tblParameterAccountingByBankInterestReceivedExp)
+        Assert.Null(Accounting.BankChargesExp)
     End Sub
 
     ' A lookup list from the server is filtered on the client, as the V4 screens do to hide archived rows.

@@ -537,10 +537,13 @@ Public Class tblExpense
     ''' </summary>
     Public Function AddEntityToCollection(Entity As IObjectWithChangeTracker) As Boolean Implements IRecordCard.AddEntityToCollection
         Dim EntityType As Type = Entity.GetType
-        If EntityType Is GetType(tblParameterAccounting) Then
+        Dim Accounting = TryCast(Entity, tblParameterAccounting)
+        ' A record goes into the link whose key names this expense; one that names none goes into
+        ' bank charges.
+        If EntityType Is GetType(tblParameterAccounting) AndAlso (Object.Equals(Accounting.BankChargesExp, _expense) OrElse Not (Object.Equals(Accounting.BankInterestPaidExp, _expense) OrElse Object.Equals(Accounting.BankInterestReceivedExp, _expense))) Then
             tblParameterAccountingByBankChargesExp.Add(Entity)
             Return True
-        ElseIf EntityType Is GetType(tblParameterAccounting) Then
+        ElseIf EntityType Is GetType(tblParameterAccounting) AndAlso Object.Equals(Accounting.BankInterestPaidExp, _expense) Then
             tblParameterAccountingByBankInterestPaidExp.Add(Entity)
             Return True
         ElseIf EntityType Is GetType(tblParameterAccounting) Then
