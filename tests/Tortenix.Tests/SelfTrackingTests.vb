@@ -100,6 +100,16 @@ Public Class SelfTrackingTests
         Assert.True(Expense.AddEntityToCollection(Accounting))
         Assert.Contains(Accounting, Expense.tblParameterAccountingByBankInterestReceivedExp)
         Assert.Null(Accounting.BankChargesExp)
+
+        Dim Media As New tblMedia
+        Dim Section As New tblEventSection With {.EventSectionImage3 = Media.MediaID}
+        Dim Partner As New tblEvent With {.Partner2Image = Media.MediaID}
+        Assert.True(Media.AddEntityToCollection(Section))
+        Assert.True(Media.AddEntityToCollection(Partner))
+        Assert.Contains(Section, Media.tblEventSectionByEventSectionImage3)
+        Assert.Null(Section.EventSectionImage1)
+        Assert.Contains(Partner, Media.tblEventByPartner2Image)
+        Assert.Null(Partner.EventImage)
     End Sub
 
     ' A lookup list from the server is filtered on the client, as the V4 screens do to hide archived rows.

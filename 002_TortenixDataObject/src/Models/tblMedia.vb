@@ -93,7 +93,20 @@ Namespace Models
 
             Select Case Entity.GetType()
                 Case GetType(tblEventSection)
-                    tblEventSectionByEventSectionImage1.Add(DirectCast(Entity, tblEventSection))
+                    ' A record goes into the link whose key names this media; one that names none
+                    ' goes into the first link.
+                    Dim section = DirectCast(Entity, tblEventSection)
+                    If Object.Equals(section.EventSectionImage1, MediaID) Then
+                        tblEventSectionByEventSectionImage1.Add(section)
+                    ElseIf Object.Equals(section.EventSectionImage2, MediaID) Then
+                        tblEventSectionByEventSectionImage2.Add(section)
+                    ElseIf Object.Equals(section.EventSectionImage3, MediaID) Then
+                        tblEventSectionByEventSectionImage3.Add(section)
+                    ElseIf Object.Equals(section.EventSectionImage4, MediaID) Then
+                        tblEventSectionByEventSectionImage4.Add(section)
+                    Else
+                        tblEventSectionByEventSectionImage1.Add(section)
+                    End If
                     Return True
                 Case GetType(tblEventSection)
                     tblEventSectionByEventSectionImage2.Add(DirectCast(Entity, tblEventSection))
@@ -105,7 +118,16 @@ Namespace Models
                     tblEventSectionByEventSectionImage4.Add(DirectCast(Entity, tblEventSection))
                     Return True
                 Case GetType(tblEvent)
-                    tblEventByEventImage.Add(DirectCast(Entity, tblEvent))
+                    Dim evt = DirectCast(Entity, tblEvent)
+                    If Object.Equals(evt.EventImage, MediaID) Then
+                        tblEventByEventImage.Add(evt)
+                    ElseIf Object.Equals(evt.Partner1Image, MediaID) Then
+                        tblEventByPartner1Image.Add(evt)
+                    ElseIf Object.Equals(evt.Partner2Image, MediaID) Then
+                        tblEventByPartner2Image.Add(evt)
+                    Else
+                        tblEventByEventImage.Add(evt)
+                    End If
                     Return True
                 Case GetType(tblEvent)
                     tblEventByPartner1Image.Add(DirectCast(Entity, tblEvent))
