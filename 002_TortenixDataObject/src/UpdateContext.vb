@@ -28,7 +28,7 @@ Public Class UpdateContext
         'NB Tortenix Constructor
         Me.UserID = UserID
         Me.FunctionKey = FunctionKey
-        SourceType = "P"
+        SourceType = "A"
     End Sub
 
     ''' <summary>

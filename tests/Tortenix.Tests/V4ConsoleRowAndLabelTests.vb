@@ -21,6 +21,7 @@ Public Class V4ConsoleRowAndLabelTests
         Dim Expense As New tblExpense With {.ExpenseDsc = "Travel", .VATCode = Vat.ID.Value}
         Dim SavedGroup As tblGroup = Nothing
         Dim SavedExpense As tblExpense = Nothing
+        Dim SaveContext As UpdateContext = Nothing
         Dim Services As New V4FormTests.DataServices
         Services.Answers("GetGroup") = Function(Args) If(CType(Args(1), Guid) = Group.GroupId, Group, Nothing)
         Services.Answers("UpdateGroup") = Function(Args)
@@ -30,6 +31,7 @@ Public Class V4ConsoleRowAndLabelTests
         Services.Answers("GetExpense") = Function(Args) If(CType(Args(1), Guid) = Expense.Expense, Expense, Nothing)
         Services.Answers("VATCodeLK") = Function(Args) New Tortenix.Manager.DataObject.DataObjectLookupBase(Of dtoVatCodeLookup)(New List(Of dtoVatCodeLookup) From {Vat})
         Services.Answers("UpdateExpense") = Function(Args)
+                                                 SaveContext = CType(Args(1), UpdateContext)
                                                  SavedExpense = CType(Args(2), tblExpense)
                                                  Return Nothing
                                              End Function
@@ -71,6 +73,8 @@ Public Class V4ConsoleRowAndLabelTests
                 Card.tbRecordCardBaseToolBarManager.Tools("Save").PerformClick()
 
                 Assert.Equal("Travel and Parking", SavedExpense.ExpenseDsc)
+                ' The desktop program's save reaches the service as its own ("A", Admin in the audit log), not as Live Parent's "P".
+                Assert.Equal("A", SaveContext.SourceType)
                 Assert.Equal("Travel and Parking", Expenses(1).ExpenseDsc)
                 Assert.Equal("Postage", Expenses(0).ExpenseDsc)
             Finally
