@@ -161,7 +161,7 @@ Public Class frmSql
                                 Return False
 
                             End Try
-                        Case "UPDA"
+                        Case "UPDA", "INSE"
                             flgValid = True
                             'Execute UPDATE or INSERT command
                             Dim password As String = InputBox("Please enter support password", "Option only available to Tortenix Support", 0, 32)
@@ -246,12 +246,14 @@ Public Class frmSql
                             'Invalid SQLcmd, need to interpret the statement and decide what to do with it 
                             Dim posSelect As Integer = InStr(1, txtSQL.Text.ToLower, "select ")
                             Dim posUpdate As Integer = InStr(1, txtSQL.Text.ToLower, "update ")
+                            Dim posInsert As Integer = InStr(1, txtSQL.Text.ToLower, "insert ")
                             Dim posDelete As Integer = InStr(1, txtSQL.Text.ToLower, "delete ")
-                            If posSelect > posUpdate And posSelect > posDelete Then
+                            ' A statement that alters records takes that path, whatever select it holds.
+                            If posSelect > 0 And posUpdate = 0 And posInsert = 0 And posDelete = 0 Then
                                 SQLCmd = "SELE"
-                            ElseIf posUpdate > posSelect And posUpdate > posDelete Then
+                            ElseIf posUpdate > 0 Or posInsert > 0 Then
                                 SQLCmd = "UPDA"
-                            ElseIf posDelete > posSelect And posDelete > posUpdate Then
+                            ElseIf posDelete > 0 Then
                                 SQLCmd = "DELE"
                             Else
                                 SQLCmd = "EXEC"
