@@ -130,6 +130,8 @@ Public Class frmContactSearch
         End If
 
         Dim ContactLookUpList As New List(Of dtoContactLookup)
+        ' Bound to the empty list first, so that the grid has its band before the first search.
+        Me.dgSearchResult.DataSource = ContactLookUpList
         Me.dgSearchResult.DisplayLayout.Bands(0).Header.Caption = "Contact Search Results"
         Using da As New Contact(Common.ConnectionKey)
             Select Case m_SearchCriteriaType

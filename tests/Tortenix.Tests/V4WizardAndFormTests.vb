@@ -13,9 +13,10 @@ Imports Tortenix.Manager.DataObject
 ''' <summary>
 ''' V4 forms under Windows Forms as the program opens them: record cards as
 ''' PluginDefinition.DisplayForms opens them from the console's list (Properties, the record and
-''' the console's list), frmExternalSync as it shows it, and the Insight wizards (046's report
-''' wizard, 035's chart wizard) as the analysis opens them, against the V4 data services hosted on
-''' this machine (V4FormSession).
+''' the console's list), frmExternalSync as it shows it, the Insight wizards (046's report
+''' wizard, 035's chart wizard) as the analysis opens them, the contact search, the activity plan
+''' details and the debtor's tuition credits, against the V4 data services hosted on this machine
+''' (V4FormSession).
 ''' </summary>
 <Collection("V4 data services")>
 Public Class V4WizardAndFormTests
@@ -287,6 +288,33 @@ Public Class V4WizardAndFormTests
             Chart.Dispose()
             Example.Dispose()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub ContactSearch_BySurname_ListsTheContactFound()
+        Dim Found As New dtoContactLookup With {.ID = Guid.NewGuid, .ContactName = "Riverside Music Trust"}
+        Dim Services As New V4FormTests.DataServices
+        Services.Answers("ContactLookup") = Function(Args) If(CStr(Args(2)) = "LastName" AndAlso CStr(Args(3)) = "Riverside", New List(Of dtoContactLookup) From {Found}, New List(Of dtoContactLookup))
+
+        Using Session As V4FormSession = OpenSession(90438, "Search", "Search")
+            Services.HostIn(Session, CardServices)
+            ' The search form holds a contact card, which reads its lookups and the product as it is made.
+            Services.HostIn(Session, ("Contact", "Dashboard"), ("JobRole", "Education"), ("BusinessType", "Education"), ("Department", "Education"), ("User", "Dashboard"))
+            Common.Product = New TortenixQuorum
+
+            Dim Search As New Tortenix.Dashboard.frmContactSearch
+            Try
+                Search.Show()
+                CType(Search.Controls.Find("rdoSurname", True).Single, RadioButton).Checked = True
+                Search.Controls.Find("txtSearch", True).Single.Text = "Riverside"
+                CType(Search.Controls.Find("btnSearch", True).Single, Button).PerformClick()
+
+                Dim Results = CType(Search.Controls.Find("dgSearchResult", True).Single, Infragistics.Win.UltraWinGrid.UltraGrid)
+                Assert.Equal({"Riverside Music Trust"}, Results.Rows.Select(Function(R) R.Cells("ContactName").Text))
+            Finally
+                Search.Dispose()
+            End Try
+        End Using
     End Sub
 
 End Class
