@@ -317,4 +317,42 @@ Public Class V4WizardAndFormTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ActivityPlanMaintain_PupilActivitySavedWithItsVenueUnchanged_KeepsTheVenueAndItsRooms()
+        Dim Activity As New dtoActivityLookup With {.ID = Guid.NewGuid, .ActivityDsc = "Piano"}
+        Dim School As Guid = Guid.NewGuid
+        Dim Room As Guid = Guid.NewGuid
+        Dim Diary As New tblDiaryVenue With {.VenueRoom = Room}
+        Dim Schedule As New tblSchedule
+        Schedule.tblDiaryVenues.Add(Diary)
+        Dim Provision As New tblProvision
+        Provision.tblSchedules.Add(Schedule)
+        Dim Plan As New tblActivityPlan With {.ActivityPlanDsc = "Piano - Amy Shaw", .Activity = Activity.ID.Value, .PupilActivity = True,
+                                              .VenueContactID = School, .VenueContactCategory = 8, .VenueDsc = "Hill Primary"}
+        Plan.tblProvisions.Add(Provision)
+        Dim Services As New V4FormTests.DataServices
+        Services.Answers("ActivityLK") = Function(Args) V4FormTests.Lookup(Activity)
+
+        Using Session As V4FormSession = OpenSession(90439, "ActivityPlanMaintain", "Activity Plan")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("Activity", "Education"), ("ActivityRate", "Education"), ("ProvisionType", "Education"), ("BillingType", "Education"), ("School", "Education"))
+            ' As the console sets it (frmConsole.9): the charge options read the product.
+            Common.Product = New TortenixQuorum
+
+            Dim Saved As tblActivityPlan = Nothing
+            Dim Maintain As New Tortenix.Dashboard.frmActivityPlanMaintain
+            Try
+                ' The user saves the plan as it opened.
+                WhenShown(Maintain, Sub() Maintain.ApplyChanges())
+                Maintain.Display("P", Plan, "Amy Shaw", New Action(Of tblActivityPlan, Boolean)(Sub(Updated, RateChanged) Saved = Updated))
+
+                Assert.Same(Plan, Saved)
+                Assert.Equal(School, Plan.VenueContactID)
+                Assert.Equal(Room, Diary.VenueRoom)
+            Finally
+                Maintain.Dispose()
+            End Try
+        End Using
+    End Sub
+
 End Class
