@@ -134,9 +134,8 @@ Public Class TortenixTuitionCredits
                 _tblDLInvoice.InvoiceSetId = dalInvoiceSet.InvoiceSetLookup(False).Item(0).ID
             End Using
             Using dalBillingType As New BillingType(common.ConnectionKey)
-                ' The billing type and ledger code come from the hidden grid editor combos'
-                ' current Value, not from the credit being added.
-                _tblDLInvoice.BillingPeriod = dalBillingType.GetBillingPeriodFromDate(CType(cbxBillingType.Value, Guid), Date.Now).BillingPeriod
+                ' The billing type and ledger code are the ones of the credit being added.
+                _tblDLInvoice.BillingPeriod = dalBillingType.GetBillingPeriodFromDate(tblPupilTuitionCredit.BillingType, Date.Now).BillingPeriod
             End Using
 
             _tblDLInvoice.TransDate = Date.Now
@@ -180,7 +179,7 @@ Public Class TortenixTuitionCredits
             _tblDLInvoiceLine.SourceType = 11
             _tblDLInvoiceLine.SourceID = tblPupilTuitionCredit.PupilTuitionCredit
             _tblDLInvoiceLine.Narrative = tblPupilTuitionCredit.PaymentNotes
-            _tblDLInvoiceLine.LedgerCodeID = DirectCast(cbxLedgerCode.Value, Guid)
+            _tblDLInvoiceLine.LedgerCodeID = tblPupilTuitionCredit.LedgerCode
             _tblDLInvoiceLine.Funding = tblPupilTuitionCredit.Funding
             _tblDLInvoiceLine.Department = tblPupilTuitionCredit.Department
             _tblDLInvoiceLine.PupilID = tblPupilTuitionCredit.Pupil
@@ -208,7 +207,7 @@ Public Class TortenixTuitionCredits
             _tblPayslipLine.PaySlipNo = ""
             _tblPayslipLine.PaySlipDate = Date.Now
             _tblPayslipLine.InvoiceSetID = _tblDLInvoice.InvoiceSetId
-            _tblPayslipLine.BillingType = cbxBillingType.Value
+            _tblPayslipLine.BillingType = tblPupilTuitionCredit.BillingType
             _tblPayslip.tblPayslipLines.Add(_tblPayslipLine)
 
             ' This links the credit to the payslip line using the line's TransLineId as it is now.

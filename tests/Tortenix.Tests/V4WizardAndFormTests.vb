@@ -355,4 +355,55 @@ Public Class V4WizardAndFormTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TuitionCredits_NewCredit_IsInvoicedUnderTheLedgerCodeOfItsRate()
+        Dim Pupil As New dtoPupilNameLookup With {.ID = Guid.NewGuid, .PupilName = "Amy Shaw"}
+        Dim Rate As New tblActivityRate With {.ActivityRateDsc = "Piano credits"}
+        Rate.tblActivityRateCharges.Add(New tblActivityRateCharge With {.Band1Charge = 30D})
+        Dim Ledger As New tblLedgerCode With {.LedgerCodeDsc = "Tuition credits"}
+        Dim Invoiced As tblDLInvoice = Nothing
+        Dim Services As New V4FormTests.DataServices
+        Services.Answers("GetPupilNameLookup") = Function(Args) New List(Of dtoPupilNameLookup) From {Pupil}
+        Services.Answers("ActivityRateLK") = Function(Args) V4FormTests.Lookup(New dtoActivityRateLookup With {.ID = Rate.ActivityRate, .ActivityRateDsc = Rate.ActivityRateDsc, .CreditBased = True})
+        Services.Answers("GetActivityRate") = Function(Args) Rate
+        Services.Answers("GetLedgerCodeByActivityRate") = Function(Args) Ledger
+        Services.Answers("LedgerCodeLK") = Function(Args) V4FormTests.Lookup(New dtoLedgerCodeLookup With {.ID = Guid.NewGuid, .LedgerCodeDsc = "Instrument hire"},
+                                                                              New dtoLedgerCodeLookup With {.ID = Ledger.LedgerCodeId, .LedgerCodeDsc = Ledger.LedgerCodeDsc})
+        Services.Answers("GetParameterFinanceNoCaching") = Function(Args) New tblParameterFinance With {.VATCode = Guid.NewGuid}
+        Services.Answers("InvoiceSetLK") = Function(Args) V4FormTests.Lookup(New dtoInvoiceSetLookup With {.ID = Guid.NewGuid, .RecordDsc = "Tuition"})
+        Services.Answers("UpdateDLInvoice") = Function(Args)
+                                                  Invoiced = CType(Args(2), tblDLInvoice)
+                                                  Return Nothing
+                                              End Function
+
+        Using Session As V4FormSession = OpenSession(90440, "TuitionCredit", "Tuition Credits")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("Pupil", "Education"), ("PupilTuitionCredit", "Finance"), ("ActivityRate", "Education"), ("BillingType", "Education"), ("LedgerCode", "EducationFinance"),
+                            ("InvoiceSet", "EducationFinance"), ("VatCode", "EducationFinance"), ("ParameterFinance", "Finance"), ("ParameterEducation", "Education"), ("Department", "Education"),
+                            ("Funding", "Education"), ("DLInvoice", "EducationFinance"), ("Payslip", "EducationFinance"), ("LedgerAllocation", "Finance"))
+
+            ' The debtor's tuition credits tab, as the debtor card holds it.
+            Dim Card As New Form
+            Dim Credits As New Tortenix.Dashboard.TortenixTuitionCredits
+            Try
+                Card.Controls.Add(Credits)
+                Card.Show()
+                Credits.Display("TuitionCredit", Guid.NewGuid)
+                Assert.True(Credits.RibbonToolClick(New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(New Infragistics.Win.UltraWinToolbars.ButtonTool("TuitionCredit_New"), Nothing)))
+
+                Using NewCredit = Application.OpenForms.OfType(Of Tortenix.Dashboard.frmNewPupilTuitionCredit).Single
+                    CType(NewCredit.Controls.Find("cbxPupil", True).Single, Infragistics.Win.UltraWinGrid.UltraCombo).Value = Pupil.ID.Value
+                    CType(NewCredit.Controls.Find("cbxActivityRate", True).Single, Infragistics.Win.UltraWinGrid.UltraCombo).Value = Rate.ActivityRate
+                    CType(NewCredit.Controls.Find("nupDuration", True).Single, NumericUpDown).Value = 60
+                    Assert.True(NewCredit.UpdateOK())
+                End Using
+                Assert.True(Credits.UpdateOk())
+
+                Assert.Equal(Ledger.LedgerCodeId, Invoiced.tblDLInvoiceLines.Single.LedgerCodeID)
+            Finally
+                Card.Dispose()
+            End Try
+        End Using
+    End Sub
+
 End Class
