@@ -83,6 +83,35 @@ Public Class SelfTrackingTests
         Assert.True(Copy.ChangeTracker.ChangeTrackingEnabled)
     End Sub
 
+    ' Where a record links to the same parent type more than once, AddEntityToCollection puts a child into
+    ' the link its key names, and leaves the child's other links as they were.
+    <Fact>
+    Public Sub AddEntityToCollectionUsesTheLinkTheChildsKeyNames()
+        Dim Assessment As New tblAssessment
+        Dim OtherAssessment As Guid = Guid.NewGuid
+        Dim Activity As New tblTeacherActivity With {.FromAssessment = OtherAssessment, .ToAssessment = Assessment.Assessment}
+        Assert.True(Assessment.AddEntityToCollection(Activity))
+        Assert.Contains(Activity, Assessment.tblTeacherActivityByToAssessment)
+        Assert.Empty(Assessment.tblTeacherActivityByFromAssessment)
+        Assert.Equal(OtherAssessment, Activity.FromAssessment)
+
+        Dim Expense As New tblExpense
+        Dim Accounting As New tblParameterAccounting With {.BankInterestReceivedExp = Expense.Expense}
+        Assert.True(Expense.AddEntityToCollection(Accounting))
+        Assert.Contains(Accounting, Expense.tblParameterAccountingByBankInterestReceivedExp)
+        Assert.Null(Accounting.BankChargesExp)
+
+        Dim Media As New tblMedia
+        Dim Section As New tblEventSection With {.EventSectionImage3 = Media.MediaID}
+        Dim Partner As New tblEvent With {.Partner2Image = Media.MediaID}
+        Assert.True(Media.AddEntityToCollection(Section))
+        Assert.True(Media.AddEntityToCollection(Partner))
+        Assert.Contains(Section, Media.tblEventSectionByEventSectionImage3)
+        Assert.Null(Section.EventSectionImage1)
+        Assert.Contains(Partner, Media.tblEventByPartner2Image)
+        Assert.Null(Partner.EventImage)
+    End Sub
+
     ' A lookup list from the server is filtered on the client, as the V4 screens do to hide archived rows.
     <Fact>
     Public Sub LookupListFiltersArchivedRows()

@@ -13,9 +13,10 @@ Imports Tortenix.Manager.DataObject
 ''' <summary>
 ''' V4 forms under Windows Forms as the program opens them: record cards as
 ''' PluginDefinition.DisplayForms opens them from the console's list (Properties, the record and
-''' the console's list), frmExternalSync as it shows it, and the Insight wizards (046's report
-''' wizard, 035's chart wizard) as the analysis opens them, against the V4 data services hosted on
-''' this machine (V4FormSession).
+''' the console's list), frmExternalSync as it shows it, the Insight wizards (046's report
+''' wizard, 035's chart wizard) as the analysis opens them, the contact search, the activity plan
+''' details and the debtor's tuition credits, against the V4 data services hosted on this machine
+''' (V4FormSession).
 ''' </summary>
 <Collection("V4 data services")>
 Public Class V4WizardAndFormTests
@@ -287,6 +288,122 @@ Public Class V4WizardAndFormTests
             Chart.Dispose()
             Example.Dispose()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub ContactSearch_BySurname_ListsTheContactFound()
+        Dim Found As New dtoContactLookup With {.ID = Guid.NewGuid, .ContactName = "Riverside Music Trust"}
+        Dim Services As New V4FormTests.DataServices
+        Services.Answers("ContactLookup") = Function(Args) If(CStr(Args(2)) = "LastName" AndAlso CStr(Args(3)) = "Riverside", New List(Of dtoContactLookup) From {Found}, New List(Of dtoContactLookup))
+
+        Using Session As V4FormSession = OpenSession(90438, "Search", "Search")
+            Services.HostIn(Session, CardServices)
+            ' The search form holds a contact card, which reads its lookups and the product as it is made.
+            Services.HostIn(Session, ("Contact", "Dashboard"), ("JobRole", "Education"), ("BusinessType", "Education"), ("Department", "Education"), ("User", "Dashboard"))
+            Common.Product = New TortenixQuorum
+
+            Dim Search As New Tortenix.Dashboard.frmContactSearch
+            Try
+                Search.Show()
+                CType(Search.Controls.Find("rdoSurname", True).Single, RadioButton).Checked = True
+                Search.Controls.Find("txtSearch", True).Single.Text = "Riverside"
+                CType(Search.Controls.Find("btnSearch", True).Single, Button).PerformClick()
+
+                Dim Results = CType(Search.Controls.Find("dgSearchResult", True).Single, Infragistics.Win.UltraWinGrid.UltraGrid)
+                Assert.Equal({"Riverside Music Trust"}, Results.Rows.Select(Function(R) R.Cells("ContactName").Text))
+            Finally
+                Search.Dispose()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ActivityPlanMaintain_PupilActivitySavedWithItsVenueUnchanged_KeepsTheVenueAndItsRooms()
+        Dim Activity As New dtoActivityLookup With {.ID = Guid.NewGuid, .ActivityDsc = "Piano"}
+        Dim School As Guid = Guid.NewGuid
+        Dim Room As Guid = Guid.NewGuid
+        Dim Diary As New tblDiaryVenue With {.VenueRoom = Room}
+        Dim Schedule As New tblSchedule
+        Schedule.tblDiaryVenues.Add(Diary)
+        Dim Provision As New tblProvision
+        Provision.tblSchedules.Add(Schedule)
+        Dim Plan As New tblActivityPlan With {.ActivityPlanDsc = "Piano - Amy Shaw", .Activity = Activity.ID.Value, .PupilActivity = True,
+                                              .VenueContactID = School, .VenueContactCategory = 8, .VenueDsc = "Hill Primary"}
+        Plan.tblProvisions.Add(Provision)
+        Dim Services As New V4FormTests.DataServices
+        Services.Answers("ActivityLK") = Function(Args) V4FormTests.Lookup(Activity)
+
+        Using Session As V4FormSession = OpenSession(90439, "ActivityPlanMaintain", "Activity Plan")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("Activity", "Education"), ("ActivityRate", "Education"), ("ProvisionType", "Education"), ("BillingType", "Education"), ("School", "Education"))
+            ' As the console sets it (frmConsole.9): the charge options read the product.
+            Common.Product = New TortenixQuorum
+
+            Dim Saved As tblActivityPlan = Nothing
+            Dim Maintain As New Tortenix.Dashboard.frmActivityPlanMaintain
+            Try
+                ' The user saves the plan as it opened.
+                WhenShown(Maintain, Sub() Maintain.ApplyChanges())
+                Maintain.Display("P", Plan, "Amy Shaw", New Action(Of tblActivityPlan, Boolean)(Sub(Updated, RateChanged) Saved = Updated))
+
+                Assert.Same(Plan, Saved)
+                Assert.Equal(School, Plan.VenueContactID)
+                Assert.Equal(Room, Diary.VenueRoom)
+            Finally
+                Maintain.Dispose()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TuitionCredits_NewCredit_IsInvoicedUnderTheLedgerCodeOfItsRate()
+        Dim Pupil As New dtoPupilNameLookup With {.ID = Guid.NewGuid, .PupilName = "Amy Shaw"}
+        Dim Rate As New tblActivityRate With {.ActivityRateDsc = "Piano credits"}
+        Rate.tblActivityRateCharges.Add(New tblActivityRateCharge With {.Band1Charge = 30D})
+        Dim Ledger As New tblLedgerCode With {.LedgerCodeDsc = "Tuition credits"}
+        Dim Invoiced As tblDLInvoice = Nothing
+        Dim Services As New V4FormTests.DataServices
+        Services.Answers("GetPupilNameLookup") = Function(Args) New List(Of dtoPupilNameLookup) From {Pupil}
+        Services.Answers("ActivityRateLK") = Function(Args) V4FormTests.Lookup(New dtoActivityRateLookup With {.ID = Rate.ActivityRate, .ActivityRateDsc = Rate.ActivityRateDsc, .CreditBased = True})
+        Services.Answers("GetActivityRate") = Function(Args) Rate
+        Services.Answers("GetLedgerCodeByActivityRate") = Function(Args) Ledger
+        Services.Answers("LedgerCodeLK") = Function(Args) V4FormTests.Lookup(New dtoLedgerCodeLookup With {.ID = Guid.NewGuid, .LedgerCodeDsc = "Instrument hire"},
+                                                                              New dtoLedgerCodeLookup With {.ID = Ledger.LedgerCodeId, .LedgerCodeDsc = Ledger.LedgerCodeDsc})
+        Services.Answers("GetParameterFinanceNoCaching") = Function(Args) New tblParameterFinance With {.VATCode = Guid.NewGuid}
+        Services.Answers("InvoiceSetLK") = Function(Args) V4FormTests.Lookup(New dtoInvoiceSetLookup With {.ID = Guid.NewGuid, .RecordDsc = "Tuition"})
+        Services.Answers("UpdateDLInvoice") = Function(Args)
+                                                  Invoiced = CType(Args(2), tblDLInvoice)
+                                                  Return Nothing
+                                              End Function
+
+        Using Session As V4FormSession = OpenSession(90440, "TuitionCredit", "Tuition Credits")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("Pupil", "Education"), ("PupilTuitionCredit", "Finance"), ("ActivityRate", "Education"), ("BillingType", "Education"), ("LedgerCode", "EducationFinance"),
+                            ("InvoiceSet", "EducationFinance"), ("VatCode", "EducationFinance"), ("ParameterFinance", "Finance"), ("ParameterEducation", "Education"), ("Department", "Education"),
+                            ("Funding", "Education"), ("DLInvoice", "EducationFinance"), ("Payslip", "EducationFinance"), ("LedgerAllocation", "Finance"))
+
+            ' The debtor's tuition credits tab, as the debtor card holds it.
+            Dim Card As New Form
+            Dim Credits As New Tortenix.Dashboard.TortenixTuitionCredits
+            Try
+                Card.Controls.Add(Credits)
+                Card.Show()
+                Credits.Display("TuitionCredit", Guid.NewGuid)
+                Assert.True(Credits.RibbonToolClick(New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(New Infragistics.Win.UltraWinToolbars.ButtonTool("TuitionCredit_New"), Nothing)))
+
+                Using NewCredit = Application.OpenForms.OfType(Of Tortenix.Dashboard.frmNewPupilTuitionCredit).Single
+                    CType(NewCredit.Controls.Find("cbxPupil", True).Single, Infragistics.Win.UltraWinGrid.UltraCombo).Value = Pupil.ID.Value
+                    CType(NewCredit.Controls.Find("cbxActivityRate", True).Single, Infragistics.Win.UltraWinGrid.UltraCombo).Value = Rate.ActivityRate
+                    CType(NewCredit.Controls.Find("nupDuration", True).Single, NumericUpDown).Value = 60
+                    Assert.True(NewCredit.UpdateOK())
+                End Using
+                Assert.True(Credits.UpdateOk())
+
+                Assert.Equal(Ledger.LedgerCodeId, Invoiced.tblDLInvoiceLines.Single.LedgerCodeID)
+            Finally
+                Card.Dispose()
+            End Try
+        End Using
     End Sub
 
 End Class
