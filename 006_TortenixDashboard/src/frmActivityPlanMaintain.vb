@@ -37,13 +37,13 @@ Public Class frmActivityPlanMaintain
         End With
 
         ' For non-pupil activities the venue control is set up but hidden, and ApplyChanges never
-        ' reads it. For a pupil activity it shows the plan's venue, a centre (16) or a school.
+        ' reads it. For a pupil activity it shows the plan's venue, a centre or a school.
         If m_tblActivityPlan.PupilActivity = False Then
             Me.TortenixVenue1.Visible = False
             Me.TortenixVenue1.Display()
             Me.TortenixVenue1.VenueOptional = False
         Else
-            Me.TortenixVenue1.SetVenue(If((m_tblActivityPlan.VenueContactCategory And 16) = 16, "C", "S"), m_tblActivityPlan.VenueContactID, m_tblActivityPlan.VenueRoom, m_tblActivityPlan.VenueDsc)
+            Me.TortenixVenue1.SetVenue(If((m_tblActivityPlan.VenueContactCategory And ContactCategoryEnum.Centre) = ContactCategoryEnum.Centre, "C", "S"), m_tblActivityPlan.VenueContactID, m_tblActivityPlan.VenueRoom, m_tblActivityPlan.VenueDsc)
         End If
 
         ' The charge basis is shown here but cannot be changed.
