@@ -298,6 +298,7 @@ Public Class ActivityCategoryViewModel
         'If the Item Model is Added or Modified then update the record in the database
         If Me.ItemModel.IsAddedOrModifiedOrDeleted Then
             Reply = Await BeforeUpdateUserCodeAsync()
+            If Reply.Success = False Then Return Reply
             Me.UpdateStages += 1
             '***********Update the Database**********
             Reply = Await Proxy.UpdateActivityCategoryModelAsync(Me.ItemModel)

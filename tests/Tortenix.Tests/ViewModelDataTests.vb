@@ -132,4 +132,34 @@ Public Class ViewModelDataTests
         End Using
     End Function
 
+    ' A card whose before-update user code refuses the save.
+    Private Class RefusedActivityCategoryViewModel
+        Inherits ActivityCategoryViewModel
+        Public Overrides Function BeforeUpdateUserCodeAsync() As Task(Of ServerReplyContext)
+            Return Task.FromResult(New ServerReplyContext(False))
+        End Function
+    End Class
+
+    ' A change that the card's before-update user code refuses is not saved.
+    <Fact>
+    Public Async Function ARefusedActivityCategoryChangeIsNotSaved() As Task
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
+        Dim Stored As New ActivityCategoryModel With {.ActivityCategory = Guid.NewGuid, .ActivityCategoryDsc = "Strings"}
+        Using Proxy As New ActivityCategoryProxy
+            Assert.True((Await Proxy.UpdateActivityCategoryModelAsync(Stored)).Success)
+        End Using
+        XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel = New DisplayContainerViewModel With {.LKViewModelCollection = New LKActivityCategoryViewModelCollection}
+        Dim Card As New RefusedActivityCategoryViewModel
+        Card.SetDisplayContainerViewModel(XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel)
+        Assert.True((Await Card.GetItemAsync(Stored.ActivityCategory)).Success)
+
+        Card.ActivityCategoryDsc = "Strings and brass"
+        Dim Saved = Await Card.SaveDataAsync()
+
+        Assert.False(Saved.Success)
+        Using Proxy As New ActivityCategoryProxy
+            Assert.Equal("Strings", (Await Proxy.GetActivityCategoryModelAsync(Stored.ActivityCategory)).Model.ActivityCategoryDsc)
+        End Using
+    End Function
+
 End Class
