@@ -663,6 +663,7 @@ Public Class BusinessTypeViewModel
 		' the pre-process user code result, so the after-process hook below still runs.
 		If Me.ItemModel.IsAddedOrModifiedOrDeleted Then
 			result = Await Me.BeforeUpdateUserCodeAsync
+			If result.Success = False Then Return result
 			' The stage counter goes up before the server call and the progress counter after
 			' it.
 			Me.UpdateStages += 1

@@ -162,4 +162,33 @@ Public Class ViewModelDataTests
         End Using
     End Function
 
+    ' The same for a business type card.
+    Private Class RefusedBusinessTypeViewModel
+        Inherits BusinessTypeViewModel
+        Public Overrides Function BeforeUpdateUserCodeAsync() As Task(Of ServerReplyContext)
+            Return Task.FromResult(New ServerReplyContext(False))
+        End Function
+    End Class
+
+    <Fact>
+    Public Async Function ARefusedBusinessTypeChangeIsNotSaved() As Task
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
+        Dim Stored As New BusinessTypeModel With {.BusinessType = Guid.NewGuid, .BusinessTypeDsc = "Retail"}
+        Using Proxy As New BusinessTypeProxy
+            Assert.True((Await Proxy.UpdateBusinessTypeModelAsync(Stored)).Success)
+        End Using
+        XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel = New DisplayContainerViewModel With {.LKViewModelCollection = New LKBusinessTypeViewModelCollection}
+        Dim Card As New RefusedBusinessTypeViewModel
+        Card.SetDisplayContainerViewModel(XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel)
+        Assert.True((Await Card.GetItemAsync(Stored.BusinessType)).Success)
+
+        Card.BusinessTypeDsc = "Wholesale"
+        Dim Saved = Await Card.SaveDataAsync()
+
+        Assert.False(Saved.Success)
+        Using Proxy As New BusinessTypeProxy
+            Assert.Equal("Retail", (Await Proxy.GetBusinessTypeModelAsync(Stored.BusinessType)).Model.BusinessTypeDsc)
+        End Using
+    End Function
+
 End Class
