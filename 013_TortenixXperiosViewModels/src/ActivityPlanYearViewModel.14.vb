@@ -30,8 +30,9 @@ Partial Public Class ActivityPlanYearViewModel
 
 
         ' On failure the lookup's own reply is passed back and none of the loaded flags below
-        ' is set.
+        ' is set; the loading flag is cleared so that a later call reads the diary again.
         If ReplyContext.Success = False Then
+            DiaryItemsLoading = False
 
             Return ReplyContext
 

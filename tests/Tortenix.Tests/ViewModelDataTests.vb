@@ -4,6 +4,7 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels
 Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
+Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports Xunit
 
 ' 013's view models against the data server's stand-in (stubs/DataServer, in process on a free
@@ -189,6 +190,35 @@ Public Class ViewModelDataTests
         Using Proxy As New BusinessTypeProxy
             Assert.Equal("Retail", (Await Proxy.GetBusinessTypeModelAsync(Stored.BusinessType)).Model.BusinessTypeDsc)
         End Using
+    End Function
+
+    ' A plan year whose diary could not be read (its cache table not yet made by the sync) reads
+    ' it when asked again.
+    <Fact>
+    Public Async Function APlanYearReadsItsDiaryAfterAFailedRead() As Task
+        Await PickDatabaseAsync()
+        For Each Table In {"ActivityPlanYear", "ActivityPlan", "TuitionApplicant", "Subject", "EventDelegate", "GroupMember", "Contact", "ActivityRate"}
+            Dim Proxy = ProxyHelper.GetProxyInstance(Table)
+            Assert.True(CType(CType(ProxyHelper.GetProxyGetValidateMethod(Table), Reflection.MethodInfo).Invoke(Proxy, Nothing), ServerReplyContext).Success, Table)
+        Next
+        Dim PlanID = Guid.NewGuid, PlanYearID = Guid.NewGuid
+        Dim Contact As New ContactViewModel
+        Contact.SetRootViewModel(Contact)
+        Contact.InitialiseViewModel()
+        Dim Plan As New ActivityPlanViewModel(Contact.ActivityPlanViewModelCollection, True, New ActivityPlanModel With {.ActivityPlan = PlanID}, Nothing, False)
+        Dim Year As New ActivityPlanYearViewModel(Plan.ActivityPlanYearViewModelCollection, True, Nothing, New LKActivityPlanYearViewModel With {.LKActivityPlanYearModel = New LKActivityPlanYearModel With {.ActivityPlanYear = PlanYearID, .ActivityPlan = PlanID}}, False)
+        Assert.False((Await Year.LoadDiaryAsync()).Success)
+        Dim Session As New DiaryModel With {.ActivityPlanYear = PlanYearID, .Subject = "Violin", .SessionNo = 1, .DiaryEntryType = "S", .Duration = 30, .StartDateTime = Date.Today.AddHours(9)}
+        Using Proxy As New DiaryProxy
+            Assert.True(Proxy.ValidateLocalTable().Success)
+            Assert.True((Await Proxy.UpdateDiaryToSyncAsync(True, Session)).Success)
+        End Using
+
+        Dim Reply = Await Year.LoadDiaryAsync()
+
+        Assert.True(Reply.Success, Reply.ErrorContext?.Message)
+        Assert.True(Year.DiaryItemsLoaded)
+        Assert.Contains(Session.DiaryID, Contact.ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList.Select(Function(x) x.DiaryID))
     End Function
 
 End Class
