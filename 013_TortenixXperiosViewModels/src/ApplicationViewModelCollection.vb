@@ -535,8 +535,8 @@ Public Class ApplicationViewModelCollection
 #Region "Save to Server List"
   ''' <summary>
   ''' Steps run in this order: send the changed models in one call, run the after-update code for
-  ''' changed items, run the process code for all items, then accept changes. A failure in either
-  ''' follow-up step returns at once, and no item reaches AcceptAllChanges.
+  ''' changed items, run the process code for all items, then accept changes. A failure of the send
+  ''' or of either follow-up step returns at once, and no item reaches AcceptAllChanges.
   ''' </summary>
   Public Async Function UpdateListAsync(Optional ObjectStateAction As ObjectStateActionEnum = ObjectStateActionEnum.All) As Task(Of ServerReplyContext)
     Dim Reply As ServerReplyContext = New ServerReplyContext
@@ -548,6 +548,7 @@ Public Class ApplicationViewModelCollection
     ' advanced. The process step below still runs.
     If UpdateList.Count > 0 Then
       Reply = Await Proxy.UpdateApplicationModelListAsync(UpdateList)
+      If Reply.Success = False Then Return Reply
 
       For Each VM As ApplicationViewModel In VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted)
         ' Reply is overwritten here, so the result of the list update is replaced by the result of

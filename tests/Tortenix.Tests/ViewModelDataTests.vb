@@ -221,4 +221,27 @@ Public Class ViewModelDataTests
         Assert.Contains(Session.DiaryID, Contact.ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList.Select(Function(x) x.DiaryID))
     End Function
 
+    ' Applications the server refuses to store (here one removed on the server meanwhile) keep
+    ' their edits and report the failure.
+    <Fact>
+    Public Async Function AnApplicationListTheServerRefusesKeepsItsEdits() As Task
+        Await PickDatabaseAsync()
+        Dim Stored As New ApplicationModel With {.ApplicationID = Guid.NewGuid, .ApplicationRef = "A100"}
+        Using Proxy As New ApplicationProxy
+            Assert.True((Await Proxy.UpdateApplicationModelAsync(Stored)).Success)
+            Dim Removed As New ApplicationModel With {.ApplicationID = Stored.ApplicationID}
+            Removed.MarkAsDeleted()
+            Assert.True((Await Proxy.UpdateApplicationModelAsync(Removed)).Success)
+        End Using
+        Stored.AcceptAllChanges()
+        Dim Applications As New ApplicationViewModelCollection(Nothing, Nothing, Nothing, False)
+        Dim Application As New ApplicationViewModel(Applications, True, Stored)
+        Application.ApplicationRef = "A101"
+
+        Dim Saved = Await Applications.UpdateListAsync()
+
+        Assert.False(Saved.Success)
+        Assert.True(Stored.IsUpdateRequired(DataEnums.ObjectStateActionEnum.All))
+    End Function
+
 End Class
