@@ -173,7 +173,7 @@ Public Class BookerViewModel
         Get
             ' This fixed value is the bit cleared from the contact in
             ' AfterUpdateUserCodeAsync.
-            Return XperiosEnums.ContactCategoryEnum.Teacher
+            Return XperiosEnums.ContactCategoryEnum.Booker
         End Get
     End Property
 

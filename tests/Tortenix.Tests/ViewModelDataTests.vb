@@ -244,4 +244,28 @@ Public Class ViewModelDataTests
         Assert.True(Stored.IsUpdateRequired(DataEnums.ObjectStateActionEnum.All))
     End Function
 
+    ' Deleting a contact's booker record takes the booker category off the contact, and only it.
+    <Fact>
+    Public Async Function DeletingABookerTakesTheBookerCategoryOffItsContact() As Task
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
+        Dim ContactID = Guid.NewGuid
+        Using Proxy As New BookerProxy
+            Assert.True((Await Proxy.UpdateBookerModelAsync(New BookerModel With {.Booker = ContactID})).Success)
+            Assert.True(Proxy.ValidateLocalTable().Success)
+        End Using
+        Dim Contact As New ContactViewModel
+        Contact.SetRootViewModel(Contact)
+        Contact.InitialiseViewModel()
+        Contact.LKViewModel = New LKContactViewModel With {.LKContactModel = New LKContactModel With {.ContactID = ContactID,
+            .ContactCategory = XperiosEnums.ContactCategoryEnum.Booker Or XperiosEnums.ContactCategoryEnum.Teacher}}
+        XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel = New DisplayContainerViewModel With {.LKViewModelCollection = New LKContactViewModelCollection}
+        Dim Card As New BookerViewModel(False, Contact, Contact, False) With {.ContactViewModel = Contact, .ID = ContactID}
+        Assert.True((Await Card.GetItemAsync(-1)).Success)
+
+        Dim Deleted = Await Card.DeleteAsync("Booker", False)
+
+        Assert.True(Deleted.Success, Deleted.ErrorContext?.Message)
+        Assert.Equal(CInt(XperiosEnums.ContactCategoryEnum.Teacher), Contact.LKContactViewModel.ContactCategory)
+    End Function
+
 End Class
