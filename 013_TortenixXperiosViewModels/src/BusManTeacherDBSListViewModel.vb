@@ -239,7 +239,7 @@ Public Class BusManTeacherDBSListViewModel : Inherits DialogViewModel
     End Function
 
     Public Async Function LoadDBSListAsync() As Task
-        Dim ReplyContext = Await New Teacher_SelectTeacherDBSInfoProxy().SelectByAsync(Nothing, Nothing)
+        Dim ReplyContext = Await New Teacher_SelectTeacherDBSInfoProxy().SelectByAsync(Nothing, If(LKAcademicYearViewModel Is Nothing, Guid.Empty, LKAcademicYearViewModel.ID))
 
         ' If the load fails, the current rows are left as they are.
         If ReplyContext.Success Then

@@ -268,4 +268,35 @@ Public Class ViewModelDataTests
         Assert.Equal(CInt(XperiosEnums.ContactCategoryEnum.Teacher), Contact.LKContactViewModel.ContactCategory)
     End Function
 
+    ''' <summary>Keeps the address of each request the proxies send.</summary>
+    Private Class RequestLog
+        Inherits Net.Http.DelegatingHandler
+        Public ReadOnly Requests As New Concurrent.ConcurrentQueue(Of String)
+        Protected Overrides Function SendAsync(Request As Net.Http.HttpRequestMessage, Cancel As CancellationToken) As Task(Of Net.Http.HttpResponseMessage)
+            Requests.Enqueue(Request.RequestUri.ToString)
+            Return MyBase.SendAsync(Request, Cancel)
+        End Function
+    End Class
+
+    ' The teachers' DBS list reloaded for the academic year the user picks asks for that year.
+    <Fact>
+    Public Async Function TheDBSListAsksForTheAcademicYearPicked() As Task
+        Await PickDatabaseAsync()
+        Dim Log As New RequestLog With {.InnerHandler = New Net.Http.HttpClientHandler}
+        Dim Client As New Net.Http.HttpClient(Log) With {.BaseAddress = New Uri(Server.Address)}
+        TortenixBaseProxy.SetWebAccessDefaults(Function() Task.FromResult(Client))
+        Dim Dialog As New BusManTeacherDBSListViewModel
+        Dialog.InitialiseViewModel()
+        Dim AcademicYear = Guid.NewGuid
+
+        Dialog.LKAcademicYearViewModel = New LKAcademicYearViewModel With {.LKAcademicYearModel = New LKAcademicYearModel With {.AcademicYear = AcademicYear}}
+
+        Dim Deadline = Date.Now.AddSeconds(20)
+        Do Until Log.Requests.Any(Function(x) x.Contains("SelectTeacherDBSInfo"))
+            Assert.True(Date.Now < Deadline, "The list was not reloaded")
+            Await Task.Delay(100)
+        Loop
+        Assert.Contains("AcademicYear=" & AcademicYear.ToString, Log.Requests.Single(Function(x) x.Contains("SelectTeacherDBSInfo")))
+    End Function
+
 End Class
