@@ -563,7 +563,7 @@ Public Class BaseField
         ClonedBaseField.Background = Background
         ClonedBaseField.Foreground = Foreground
         ClonedBaseField.EvaluateDuring = EvaluateDuring
-        ClonedBaseField.HideIfDuplicated = HideIfDuplicated
+        ClonedBaseField.HideIfDuplicated = New BooleanFormula(ClonedBaseField, HideIfDuplicated.PropertyName, HideIfDuplicated.DefaultValue, HideIfDuplicated.FormulaText)
     End Sub
 
     Public Overrides Function GetCommonClassType() As Type
