@@ -59,11 +59,10 @@ Partial Public Class ApplicationLineViewModel
                 ' instead of an item left over from an earlier key.
                 m_AuditionTimeSlot_AuditionTimeSlotLK = Nothing
             ElseIf m_AuditionTimeSlot_AuditionTimeSlotLK Is Nothing OrElse m_AuditionTimeSlot_AuditionTimeSlotLK.ID <> Me.AuditionTimeSlot Then
-                ' The cached item is returned as it stands, and this getter searches no lookup
-                ' list itself. The task only reads the display name and is not awaited, so
-                ' this call returns whatever is already cached.
+                ' The slot is looked up in the background and not awaited, so this call
+                ' returns whatever is already cached; the bindings are told once the slot is held.
                 Task.Run(Async Function()
-                             Dim test As String = Me.AuditionTimeSlot_DisplayName
+                             Await EnsureAuditionTimeSlot_AuditionTimeSlotLKLoadedAsync()
                          End Function)
             End If
             Return m_AuditionTimeSlot_AuditionTimeSlotLK
@@ -603,10 +602,10 @@ Partial Public Class ApplicationLineViewModel
                 ' instead of an earlier contact.
                 m_Contact1ID_ContactLK = Nothing
             ElseIf m_Contact1ID_ContactLK Is Nothing OrElse m_Contact1ID_ContactLK.ID <> Me.Contact1ID Then
-                ' The task only reads the display name and is not awaited, so this call
+                ' The contact is looked up in the background and not awaited, so this call
                 ' returns whatever contact is already cached.
                 Task.Run(Async Function()
-                             Dim test As String = Me.Contact1ID_DisplayName
+                             Await EnsureContact1ID_ContactLKLoadedAsync()
                          End Function)
             End If
             Return m_Contact1ID_ContactLK

@@ -125,4 +125,40 @@ Public Class TuitionApplicationCardTests
         Assert.Empty(Platform.Errors)
     End Function
 
+    ' An application line with an audition slot and a first contact shows both (ApplicationLineViewModel.18
+    ' AuditionTimeSlot_AuditionTimeSlotLK and Contact1ID_ContactLK): the first read looks them up in the
+    ' background and the bindings are told once each is held.
+    <Fact>
+    Public Async Function AnApplicationLineShowsItsAuditionSlotAndContact() As Task
+        Await PickDatabaseAsync()
+        CreateLocalTables()
+        Dim Slot As New AuditionTimeSlotModel With {.AuditionTimeSlot = Guid.NewGuid, .Audition = Guid.NewGuid, .SlotTime = New Date(2025, 10, 6, 9, 30, 0), .Duration = 20}
+        Using Proxy As New AuditionTimeSlotProxy
+            Dim Saved = Await Proxy.UpdateAuditionTimeSlotToSyncAsync(True, Slot)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Dim Parent As New ContactModel With {.ContactID = Guid.NewGuid, .ContactName = "Ann Lee", .Individual = True}
+        Using Proxy As New ContactProxy
+            Assert.True((Await Proxy.UpdateContactToSyncAsync(True, Parent)).Success)
+        End Using
+        Dim Lines As New ApplicationLineViewModelCollection(Nothing, Nothing, Nothing, False)
+        Dim Line As New ApplicationLineViewModel(Lines, True, New ApplicationLineModel With {.ApplicationID = Guid.NewGuid, .AuditionTimeSlot = Slot.AuditionTimeSlot, .Contact1ID = Parent.ContactID})
+        Dim SlotHeld As New TaskCompletionSource(Of Boolean)
+        Dim ContactHeld As New TaskCompletionSource(Of Boolean)
+        AddHandler Line.PropertyChanged, Sub(sender, e)
+                                             If e.PropertyName = NameOf(ApplicationLineViewModel.AuditionTimeSlot_AuditionTimeSlotLK) Then SlotHeld.TrySetResult(True)
+                                             If e.PropertyName = NameOf(ApplicationLineViewModel.Contact1ID_ContactLK) Then ContactHeld.TrySetResult(True)
+                                         End Sub
+
+        Dim FirstSlot = Line.AuditionTimeSlot_AuditionTimeSlotLK
+        Dim FirstContact = Line.Contact1ID_ContactLK
+        Dim Both = Task.WhenAll(SlotHeld.Task, ContactHeld.Task)
+        Assert.Same(Both, Await Task.WhenAny(Both, Task.Delay(20000)))
+
+        Assert.Equal(Slot.AuditionTimeSlot, Line.AuditionTimeSlot_AuditionTimeSlotLK.ID)
+        Assert.Equal(Slot.SlotTime, Line.AuditionTimeSlot_SlotTime)
+        Assert.Equal("Ann Lee", Line.Contact1ID_ContactName)
+        Assert.Empty(Platform.Errors)
+    End Function
+
 End Class
