@@ -54,8 +54,8 @@ Public Class frmExternalPupilImport
         End Using
 
         For Each ImportRecord In DataList
-            ' The first row is the header row. It is checked here, but a failed check only stops
-            ' the import when the first data row is reached.
+            ' The first row is the header row. It is checked here; a failed check stops the import
+            ' at the first data row, or after the loop when the file has no data rows.
             If RecordPos = 0 Then
                 CurrentHeaders = HeaderValidation(ImportRecord)
             Else
@@ -124,6 +124,7 @@ Public Class frmExternalPupilImport
             End If
         Next
 
+        If CurrentHeaders.HeadersValidated = False Then Return False
 
         Using ClassExternalPupil As New Pupil(CoreV4.Common.ConnectionKey)
             ' Insert (1) is the "Replace all existing external pupils" option.
