@@ -144,8 +144,9 @@ Public Class frmExternalPupilImport
                         UpdateStatusBar(ImportStage.InsertData, m_ExternalPupilList.Count - 1, m_ExternalPupilList.Count)
                     End If
                 Next
-                ' The final figure is Count - 1 of Count, for example 249/250.
-                UpdateStatusBar(ImportStage.InsertData, m_ExternalPupilList.Count - 1, m_ExternalPupilList.Count)
+                ' The final figure is Count - 1 of Count, for example 249/250; a file with no data
+                ' rows has none.
+                If m_ExternalPupilList.Count > 0 Then UpdateStatusBar(ImportStage.InsertData, m_ExternalPupilList.Count - 1, m_ExternalPupilList.Count)
             Else
 
                 Dim BatchNo As Integer = 100

@@ -15,8 +15,8 @@ Imports Tortenix.Manager.DataObject
 ''' PluginDefinition.DisplayForms opens them from the console's list (Properties, the record and
 ''' the console's list), frmExternalSync as it shows it, the Insight wizards (046's report
 ''' wizard, 035's chart wizard) as the analysis opens them, the contact search, the activity plan
-''' details and the debtor's tuition credits, against the V4 data services hosted on this machine
-''' (V4FormSession).
+''' details, the debtor's tuition credits and the external pupil import, against the V4 data
+''' services hosted on this machine (V4FormSession).
 ''' </summary>
 <Collection("V4 data services")>
 Public Class V4WizardAndFormTests
@@ -402,6 +402,38 @@ Public Class V4WizardAndFormTests
                 Assert.Equal(Ledger.LedgerCodeId, Invoiced.tblDLInvoiceLines.Single.LedgerCodeID)
             Finally
                 Card.Dispose()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExternalPupilImport_ReplacingWithAFileOfHeadersOnly_RemovesThePupilsAndSucceeds()
+        Dim Called As New List(Of String)
+        Dim Services As New V4FormTests.DataServices
+        For Each Operation In {"RemoveExternalPupils", "UpdateExternalPupils"}
+            Dim Name = Operation
+            Services.Answers(Name) = Function(Args)
+                                         Called.Add(Name)
+                                         Return Nothing
+                                     End Function
+        Next
+        Dim ImportFile As String = Path.GetTempFileName
+        File.WriteAllText(ImportFile, "UPID,FirstName,LastName" & vbCrLf)
+
+        Using Session As V4FormSession = OpenSession(90442, "ExternalPupilImport", "External Pupil Import")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("EthnicGroup", "Education"), ("Pupil", "Education"))
+            Dim Import As New Tortenix.Dashboard.frmExternalPupilImport
+            Try
+                Import.Show()
+                ' Replace all existing external pupils, the option the form opens with.
+                Import.Controls.Find("txtImportFile", True).Single.Text = ImportFile
+
+                Assert.True(Import.StartProcess())
+                Assert.Equal({"RemoveExternalPupils"}, Called)
+            Finally
+                Import.Dispose()
+                File.Delete(ImportFile)
             End Try
         End Using
     End Sub
