@@ -244,11 +244,12 @@ Public Class frmGovApplication
     End Sub
 
     ''' <summary>
-    ''' Ticking the type box reloads the school lists so they follow the current type.
+    ''' Ticking the type box, or unticking it once a type is chosen, reloads the school lists so
+    ''' they follow the current type.
     ''' </summary>
     Private Sub chkSchoolType_CheckedChanged(sender As Object, e As EventArgs) Handles chkSchoolType.CheckedChanged
         Me.cbxSchoolType.Visible = chkSchoolType.Checked
-        If chkSchoolType.Checked = True Then
+        If chkSchoolType.Checked = True OrElse cbxSchoolType.Value IsNot Nothing Then
             RefreshSchools()
         End If
 
@@ -272,9 +273,9 @@ Public Class frmGovApplication
 
     Private Sub RefreshSchools()
 
-        ' A type filter is applied only when a school type value is present. Otherwise the full
-        ' school lists are loaded. Hidden combos are left unchanged.
-        If Me.chkSchoolType.Visible AndAlso cbxSchoolType.Value IsNot Nothing Then
+        ' A type filter is applied only when the type box is ticked and a school type value is
+        ' present. Otherwise the full school lists are loaded. Hidden combos are left unchanged.
+        If Me.chkSchoolType.Checked AndAlso cbxSchoolType.Value IsNot Nothing Then
 
             If cbxSchool.Visible Then
                 ComboLookup.LookupSchool(Me.cbxSchool, cbxSchoolType.Value)

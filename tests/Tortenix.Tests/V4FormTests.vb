@@ -203,4 +203,40 @@ Public Class V4FormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A governor application (frmGovApplication, as TortenixGovApplication opens it): unticking
+    ''' the school type after choosing one lists the schools of every type again.
+    ''' </summary>
+    <Fact>
+    Public Sub GovApplication_SchoolTypeUnticked_ListsTheSchoolsOfEveryType()
+        Dim Primary As New dtoSchoolTypeLookup With {.ID = Guid.NewGuid, .SchoolTypeDsc = "Primary"}
+        Dim Hill As New dtoSchoolLookup With {.ID = Guid.NewGuid, .Name = "Hill Primary"}
+        Dim Ridge As New dtoSchoolLookup With {.ID = Guid.NewGuid, .Name = "Ridge Academy"}
+        Dim Services As New DataServices
+        Services.Answers("SchoolTypeLK") = Function(Args) Lookup(Primary)
+        Services.Answers("SchoolLK") = Function(Args) If(Args(1) IsNot Nothing AndAlso CType(Args(1), Guid) = Primary.ID.Value, New List(Of dtoSchoolLookup) From {Hill}, New List(Of dtoSchoolLookup) From {Hill, Ridge})
+
+        Using Session As V4FormSession = OpenSession(90441, "GovApplication", "Governor Applications")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("SchoolType", "Education"), ("School", "Education"))
+
+            Dim Form As New Tortenix.Dashboard.frmGovApplication
+            Try
+                Form.AddApplication(Guid.NewGuid)
+                Form.Show()
+                Dim Check = Function(Name As String) CType(Form.Controls.Find(Name, True).Single, Infragistics.Win.UltraWinEditors.UltraCheckEditor)
+                Dim Schools = CType(Form.Controls.Find("cbxSchool", True).Single, Infragistics.Win.UltraWinGrid.UltraCombo)
+                Check("chkSchool").Checked = True
+                Check("chkSchoolType").Checked = True
+                CType(Form.Controls.Find("cbxSchoolType", True).Single, Infragistics.Win.UltraWinGrid.UltraCombo).Value = Primary.ID.Value
+                Assert.Equal({"Hill Primary"}, Schools.Rows.Select(Function(R) R.Cells("Name").Text))
+
+                Check("chkSchoolType").Checked = False
+                Assert.Equal({"Hill Primary", "Ridge Academy"}, Schools.Rows.Select(Function(R) R.Cells("Name").Text))
+            Finally
+                Form.Dispose()
+            End Try
+        End Using
+    End Sub
+
 End Class
