@@ -137,6 +137,9 @@ Public Class frmGovernor
                     'A new Governor
                     tblGovernor = New Tortenix.DataObject.Models.tblGovernor
                     ConvertFromContact = True
+                    Using oContact As New Contact(ConnectionKey)
+                        tblGovernor.tblContact = oContact.GetContact(ID)
+                    End Using
                 Else
                     ConvertFromContact = False
                 End If

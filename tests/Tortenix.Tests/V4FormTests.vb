@@ -239,4 +239,40 @@ Public Class V4FormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The governor card opened from the console's list on a contact that is no governor yet: a
+    ''' new governor is made round that contact and shown.
+    ''' </summary>
+    <Fact>
+    Public Sub GovernorCard_OnAContactWithNoGovernorRow_ShowsTheContactAsANewGovernor()
+        Dim Contact As New tblContact With {.FirstName = "Ruth", .LastName = "Kemp"}
+        Dim Services As New DataServices
+        Services.Answers("GetGovernorWithContact") = Function(Args) Nothing
+        Services.Answers("GetContact") = Function(Args) If(CType(Args(1), Guid) = Contact.ContactID, Contact, Nothing)
+        ' The appointments tab's lists (a grid's drop-down takes no empty list).
+        Services.Answers("SchoolLK") = Function(Args) New List(Of dtoSchoolLookup) From {New dtoSchoolLookup With {.ID = Guid.NewGuid, .Name = "Hill Primary"}}
+        Services.Answers("GovTypeLK") = Function(Args) Lookup(New dtoGovTypeLookup With {.ID = Guid.NewGuid})
+        Services.Answers("GovFinishReasonLK") = Function(Args) Lookup(New dtoGovFinishReasonLookup With {.ID = Guid.NewGuid})
+
+        Using Session As V4FormSession = OpenSession(90442, "Governor", "Governors")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("Governor1", "Education"), ("Contact", "Dashboard"), ("Committee", "Education"), ("EthnicGroup", "Education"), ("ParameterEducation", "Education"),
+                            ("ContactActivity", "Dashboard"), ("ContactDocument", "Dashboard"), ("GovPosition", "Education"), ("GovType", "Education"), ("GovFinishReason", "Education"),
+                            ("GovDisclosureDocType", "Education"), ("School", "Education"), ("SchoolType", "Education"))
+
+            Dim ConsoleList As New BindingList(Of dtoGovernorLookup) From {New dtoGovernorLookup With {.ID = Contact.ContactID, .FirstName = "Ruth", .LastName = "Kemp"}}
+            Dim Card As New Tortenix.Dashboard.frmGovernor
+            Try
+                Card.Display(formDisplayType.Properties, Contact.ContactID, ConsoleList)
+
+                Assert.True(Card.Exists)
+                Assert.Equal("Kemp", CType(Card.Controls.Find("TortenixName1", True).Single, TortenixName).LastName)
+                ' A converted contact opens ready to be saved as a governor.
+                Assert.True(Card.Modified)
+            Finally
+                Card.Dispose()
+            End Try
+        End Using
+    End Sub
+
 End Class
