@@ -187,6 +187,9 @@ Partial Public Class frmParent
 
         Me.TortenixAddress1.Populate(Me.tblParent.tblContact.AddressLine1, Me.tblParent.tblContact.AddressLine2, Me.tblParent.tblContact.Town, Me.tblParent.tblContact.County, Me.tblParent.tblContact.Country, Me.tblParent.tblContact.PostCode)
         Me.TortenixName1.Populate(Me.tblParent.tblContact.Title, Me.tblParent.tblContact.FirstName, Me.tblParent.tblContact.MiddleName, Me.tblParent.tblContact.LastName)
+        ' Cleared after the address and home number are filled, so a flag raised while populating
+        ' does not reach UpdateOK.
+        Me.AddressChanged = False
 
         ' The profile is reloaded by ShowProfile for the newly displayed record.
         Me.ProfileDisplayed = False

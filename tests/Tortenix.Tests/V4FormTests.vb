@@ -275,4 +275,49 @@ Public Class V4FormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A parent card opened from the console's list and saved with only the email changed: the
+    ''' change-address prompt (which first reads the parent's relations) is not offered.
+    ''' </summary>
+    <Fact>
+    Public Sub ParentCard_SavedWithTheAddressUntouched_OffersNoAddressChange()
+        ' The parent's row, and its contact as the contact service reads it by the same key.
+        Dim Record As New tblParent With {.tblContact = Nothing}
+        Record.MarkAsUnchanged()
+        Dim Contact As New tblContact With {.ContactID = Record.ParentID, .FirstName = "Helen", .LastName = "Shaw", .AddressLine1 = "4 Mill Lane", .Town = "Leeds", .PostCode = "LS1 4AB", .LandLine1 = "01134960000"}
+        Contact.MarkAsUnchanged()
+        Dim RelationsRead As Boolean = False
+        Dim Saved As tblParent = Nothing
+        Dim Services As New DataServices
+        Services.Answers("GetParent") = Function(Args) If(CType(Args(1), Guid) = Record.ParentID, Record, Nothing)
+        Services.Answers("GetContact") = Function(Args) If(CType(Args(1), Guid) = Contact.ContactID, Contact, Nothing)
+        Services.Answers("GetRelations") = Function(Args)
+                                               RelationsRead = True
+                                               Return New List(Of dtoPupilRelation)
+                                           End Function
+        Services.Answers("UpdateParent") = Function(Args)
+                                               Saved = CType(Args(2), tblParent)
+                                               Return Nothing
+                                           End Function
+
+        Using Session As V4FormSession = OpenSession(90443, "Parent", "Parents")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("Parent", "Education"), ("Contact", "Dashboard"), ("ContactActivity", "Dashboard"), ("ContactPublishProfile", "Dashboard"), ("ContactDocument", "Dashboard"))
+
+            Dim ConsoleList As New BindingList(Of dtoParentLookup) From {New dtoParentLookup With {.ID = Record.ParentID, .LastName = "Shaw"}}
+            Dim Card As New Tortenix.Dashboard.frmParent
+            Try
+                Card.Display(formDisplayType.Properties, Record.ParentID, ConsoleList)
+                Card.Controls.Find("txtEmail", True).Single.Text = "helen.shaw@example.org"
+                Card.tbRecordCardBaseToolBarManager.Tools("Save").PerformClick()
+
+                Assert.Equal("helen.shaw@example.org", Saved.tblContact.Email)
+                Assert.False(RelationsRead)
+            Finally
+                Card.Close()
+                Card.Dispose()
+            End Try
+        End Using
+    End Sub
+
 End Class
