@@ -65,7 +65,7 @@ Public Class frmPupilAttendance
         With tblPupilProvision.tblPupilTuitionDetail.tblPupilTuition
             lblPupilName.Text = $"{ .FirstName} { .LastName}"
         End With
-        lblVenueDsc.Text = tblProvision.tblActivityPlan.ActivityPlanDsc
+        lblVenueDsc.Text = tblProvision.tblActivityPlan.VenueDsc
         lblProvisionDsc.Text = tblProvision.ProvisionDsc
 
         Dim lstSelectedDiaryVenueList As List(Of tblDiaryVenue) = (

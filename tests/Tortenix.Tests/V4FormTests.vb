@@ -320,4 +320,30 @@ Public Class V4FormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The attendance dialog made for a provision (its second constructor) shows the activity
+    ''' plan's venue on the venue label.
+    ''' </summary>
+    <Fact>
+    Public Sub PupilAttendance_ForAProvision_ShowsThePlansVenue()
+        Dim Plan As New tblActivityPlan With {.ActivityPlanDsc = "Piano - Amy Shaw", .VenueDsc = "Hill Primary"}
+        Dim Provision As New tblProvision With {.ProvisionDsc = "Autumn 2026", .tblActivityPlan = Plan}
+        Dim Pupil As New tblPupilTuition With {.FirstName = "Amy", .LastName = "Shaw"}
+        Dim PupilProvision As New tblPupilProvision With {.tblPupilTuitionDetail = New tblPupilTuitionDetail With {.tblPupilTuition = Pupil}}
+        Dim Services As New DataServices
+
+        Using Session As V4FormSession = OpenSession(90444, "PupilAttendance", "Pupil Attendance")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("RegisterKey", "Education"), ("Schedule", "Education"))
+
+            Dim Form As New Tortenix.Dashboard.frmPupilAttendance(PupilProvision, Provision, New List(Of tblDiaryVenue))
+            Try
+                Assert.Equal("Piano - Amy Shaw", Form.Controls.Find("lblActivityPlanDsc", True).Single.Text)
+                Assert.Equal("Hill Primary", Form.Controls.Find("lblVenueDsc", True).Single.Text)
+            Finally
+                Form.Dispose()
+            End Try
+        End Using
+    End Sub
+
 End Class
