@@ -54,8 +54,8 @@ Public Class frmExternalPupilImport
         End Using
 
         For Each ImportRecord In DataList
-            ' The first row is the header row. It is checked here, but a failed check only stops
-            ' the import when the first data row is reached.
+            ' The first row is the header row. It is checked here; a failed check stops the import
+            ' at the first data row, or after the loop when the file has no data rows.
             If RecordPos = 0 Then
                 CurrentHeaders = HeaderValidation(ImportRecord)
             Else
@@ -124,6 +124,7 @@ Public Class frmExternalPupilImport
             End If
         Next
 
+        If CurrentHeaders.HeadersValidated = False Then Return False
 
         Using ClassExternalPupil As New Pupil(CoreV4.Common.ConnectionKey)
             ' Insert (1) is the "Replace all existing external pupils" option.
@@ -143,8 +144,9 @@ Public Class frmExternalPupilImport
                         UpdateStatusBar(ImportStage.InsertData, m_ExternalPupilList.Count - 1, m_ExternalPupilList.Count)
                     End If
                 Next
-                ' The final figure is Count - 1 of Count, for example 249/250.
-                UpdateStatusBar(ImportStage.InsertData, m_ExternalPupilList.Count - 1, m_ExternalPupilList.Count)
+                ' The final figure is Count - 1 of Count, for example 249/250; a file with no data
+                ' rows has none.
+                If m_ExternalPupilList.Count > 0 Then UpdateStatusBar(ImportStage.InsertData, m_ExternalPupilList.Count - 1, m_ExternalPupilList.Count)
             Else
 
                 Dim BatchNo As Integer = 100

@@ -203,4 +203,147 @@ Public Class V4FormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A governor application (frmGovApplication, as TortenixGovApplication opens it): unticking
+    ''' the school type after choosing one lists the schools of every type again.
+    ''' </summary>
+    <Fact>
+    Public Sub GovApplication_SchoolTypeUnticked_ListsTheSchoolsOfEveryType()
+        Dim Primary As New dtoSchoolTypeLookup With {.ID = Guid.NewGuid, .SchoolTypeDsc = "Primary"}
+        Dim Hill As New dtoSchoolLookup With {.ID = Guid.NewGuid, .Name = "Hill Primary"}
+        Dim Ridge As New dtoSchoolLookup With {.ID = Guid.NewGuid, .Name = "Ridge Academy"}
+        Dim Services As New DataServices
+        Services.Answers("SchoolTypeLK") = Function(Args) Lookup(Primary)
+        Services.Answers("SchoolLK") = Function(Args) If(Args(1) IsNot Nothing AndAlso CType(Args(1), Guid) = Primary.ID.Value, New List(Of dtoSchoolLookup) From {Hill}, New List(Of dtoSchoolLookup) From {Hill, Ridge})
+
+        Using Session As V4FormSession = OpenSession(90441, "GovApplication", "Governor Applications")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("SchoolType", "Education"), ("School", "Education"))
+
+            Dim Form As New Tortenix.Dashboard.frmGovApplication
+            Try
+                Form.AddApplication(Guid.NewGuid)
+                Form.Show()
+                Dim Check = Function(Name As String) CType(Form.Controls.Find(Name, True).Single, Infragistics.Win.UltraWinEditors.UltraCheckEditor)
+                Dim Schools = CType(Form.Controls.Find("cbxSchool", True).Single, Infragistics.Win.UltraWinGrid.UltraCombo)
+                Check("chkSchool").Checked = True
+                Check("chkSchoolType").Checked = True
+                CType(Form.Controls.Find("cbxSchoolType", True).Single, Infragistics.Win.UltraWinGrid.UltraCombo).Value = Primary.ID.Value
+                Assert.Equal({"Hill Primary"}, Schools.Rows.Select(Function(R) R.Cells("Name").Text))
+
+                Check("chkSchoolType").Checked = False
+                Assert.Equal({"Hill Primary", "Ridge Academy"}, Schools.Rows.Select(Function(R) R.Cells("Name").Text))
+            Finally
+                Form.Dispose()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The governor card opened from the console's list on a contact that is no governor yet: a
+    ''' new governor is made round that contact and shown.
+    ''' </summary>
+    <Fact>
+    Public Sub GovernorCard_OnAContactWithNoGovernorRow_ShowsTheContactAsANewGovernor()
+        Dim Contact As New tblContact With {.FirstName = "Ruth", .LastName = "Kemp"}
+        Dim Services As New DataServices
+        Services.Answers("GetGovernorWithContact") = Function(Args) Nothing
+        Services.Answers("GetContact") = Function(Args) If(CType(Args(1), Guid) = Contact.ContactID, Contact, Nothing)
+        ' The appointments tab's lists (a grid's drop-down takes no empty list).
+        Services.Answers("SchoolLK") = Function(Args) New List(Of dtoSchoolLookup) From {New dtoSchoolLookup With {.ID = Guid.NewGuid, .Name = "Hill Primary"}}
+        Services.Answers("GovTypeLK") = Function(Args) Lookup(New dtoGovTypeLookup With {.ID = Guid.NewGuid})
+        Services.Answers("GovFinishReasonLK") = Function(Args) Lookup(New dtoGovFinishReasonLookup With {.ID = Guid.NewGuid})
+
+        Using Session As V4FormSession = OpenSession(90442, "Governor", "Governors")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("Governor1", "Education"), ("Contact", "Dashboard"), ("Committee", "Education"), ("EthnicGroup", "Education"), ("ParameterEducation", "Education"),
+                            ("ContactActivity", "Dashboard"), ("ContactDocument", "Dashboard"), ("GovPosition", "Education"), ("GovType", "Education"), ("GovFinishReason", "Education"),
+                            ("GovDisclosureDocType", "Education"), ("School", "Education"), ("SchoolType", "Education"))
+
+            Dim ConsoleList As New BindingList(Of dtoGovernorLookup) From {New dtoGovernorLookup With {.ID = Contact.ContactID, .FirstName = "Ruth", .LastName = "Kemp"}}
+            Dim Card As New Tortenix.Dashboard.frmGovernor
+            Try
+                Card.Display(formDisplayType.Properties, Contact.ContactID, ConsoleList)
+
+                Assert.True(Card.Exists)
+                Assert.Equal("Kemp", CType(Card.Controls.Find("TortenixName1", True).Single, TortenixName).LastName)
+                ' A converted contact opens ready to be saved as a governor.
+                Assert.True(Card.Modified)
+            Finally
+                Card.Dispose()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A parent card opened from the console's list and saved with only the email changed: the
+    ''' change-address prompt (which first reads the parent's relations) is not offered.
+    ''' </summary>
+    <Fact>
+    Public Sub ParentCard_SavedWithTheAddressUntouched_OffersNoAddressChange()
+        ' The parent's row, and its contact as the contact service reads it by the same key.
+        Dim Record As New tblParent With {.tblContact = Nothing}
+        Record.MarkAsUnchanged()
+        Dim Contact As New tblContact With {.ContactID = Record.ParentID, .FirstName = "Helen", .LastName = "Shaw", .AddressLine1 = "4 Mill Lane", .Town = "Leeds", .PostCode = "LS1 4AB", .LandLine1 = "01134960000"}
+        Contact.MarkAsUnchanged()
+        Dim RelationsRead As Boolean = False
+        Dim Saved As tblParent = Nothing
+        Dim Services As New DataServices
+        Services.Answers("GetParent") = Function(Args) If(CType(Args(1), Guid) = Record.ParentID, Record, Nothing)
+        Services.Answers("GetContact") = Function(Args) If(CType(Args(1), Guid) = Contact.ContactID, Contact, Nothing)
+        Services.Answers("GetRelations") = Function(Args)
+                                               RelationsRead = True
+                                               Return New List(Of dtoPupilRelation)
+                                           End Function
+        Services.Answers("UpdateParent") = Function(Args)
+                                               Saved = CType(Args(2), tblParent)
+                                               Return Nothing
+                                           End Function
+
+        Using Session As V4FormSession = OpenSession(90443, "Parent", "Parents")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("Parent", "Education"), ("Contact", "Dashboard"), ("ContactActivity", "Dashboard"), ("ContactPublishProfile", "Dashboard"), ("ContactDocument", "Dashboard"))
+
+            Dim ConsoleList As New BindingList(Of dtoParentLookup) From {New dtoParentLookup With {.ID = Record.ParentID, .LastName = "Shaw"}}
+            Dim Card As New Tortenix.Dashboard.frmParent
+            Try
+                Card.Display(formDisplayType.Properties, Record.ParentID, ConsoleList)
+                Card.Controls.Find("txtEmail", True).Single.Text = "helen.shaw@example.org"
+                Card.tbRecordCardBaseToolBarManager.Tools("Save").PerformClick()
+
+                Assert.Equal("helen.shaw@example.org", Saved.tblContact.Email)
+                Assert.False(RelationsRead)
+            Finally
+                Card.Close()
+                Card.Dispose()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The attendance dialog made for a provision (its second constructor) shows the activity
+    ''' plan's venue on the venue label.
+    ''' </summary>
+    <Fact>
+    Public Sub PupilAttendance_ForAProvision_ShowsThePlansVenue()
+        Dim Plan As New tblActivityPlan With {.ActivityPlanDsc = "Piano - Amy Shaw", .VenueDsc = "Hill Primary"}
+        Dim Provision As New tblProvision With {.ProvisionDsc = "Autumn 2026", .tblActivityPlan = Plan}
+        Dim Pupil As New tblPupilTuition With {.FirstName = "Amy", .LastName = "Shaw"}
+        Dim PupilProvision As New tblPupilProvision With {.tblPupilTuitionDetail = New tblPupilTuitionDetail With {.tblPupilTuition = Pupil}}
+        Dim Services As New DataServices
+
+        Using Session As V4FormSession = OpenSession(90444, "PupilAttendance", "Pupil Attendance")
+            Services.HostIn(Session, CardServices)
+            Services.HostIn(Session, ("RegisterKey", "Education"), ("Schedule", "Education"))
+
+            Dim Form As New Tortenix.Dashboard.frmPupilAttendance(PupilProvision, Provision, New List(Of tblDiaryVenue))
+            Try
+                Assert.Equal("Piano - Amy Shaw", Form.Controls.Find("lblActivityPlanDsc", True).Single.Text)
+                Assert.Equal("Hill Primary", Form.Controls.Find("lblVenueDsc", True).Single.Text)
+            Finally
+                Form.Dispose()
+            End Try
+        End Using
+    End Sub
+
 End Class
