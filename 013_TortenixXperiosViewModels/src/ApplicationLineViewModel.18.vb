@@ -63,6 +63,10 @@ Partial Public Class ApplicationLineViewModel
                 ' returns whatever is already cached; the bindings are told once the slot is held.
                 Task.Run(Async Function()
                              Await EnsureAuditionTimeSlot_AuditionTimeSlotLKLoadedAsync()
+                             ' Read once the lookup is held: after a failed lookup the read would start it again.
+                             If m_AuditionTimeSlot_AuditionTimeSlotLK IsNot Nothing AndAlso m_AuditionTimeSlot_AuditionTimeSlotLK.ID = Me.AuditionTimeSlot Then
+                                 Dim test As String = Me.AuditionTimeSlot_DisplayName
+                             End If
                          End Function)
             End If
             Return m_AuditionTimeSlot_AuditionTimeSlotLK
@@ -606,6 +610,10 @@ Partial Public Class ApplicationLineViewModel
                 ' returns whatever contact is already cached.
                 Task.Run(Async Function()
                              Await EnsureContact1ID_ContactLKLoadedAsync()
+                             ' Read once the lookup is held: after a failed lookup the read would start it again.
+                             If m_Contact1ID_ContactLK IsNot Nothing AndAlso m_Contact1ID_ContactLK.ID = Me.Contact1ID Then
+                                 Dim test As String = Me.Contact1ID_DisplayName
+                             End If
                          End Function)
             End If
             Return m_Contact1ID_ContactLK
