@@ -25,6 +25,8 @@ Public Class V5EventDelegateTests
         V5JobsTests.Stored(Await New ContactProxy(V5.Key).UpdateContactAsync(Pupil.ContactModel))
         V5JobsTests.Stored(Await New PupilProxy(V5.Key).UpdatePupilAsync(Pupil))
         Await V5.OpenAsync(Console, "Events", "Event")
+        ' A save refreshes the events list, so the list is read first, as the console shows it.
+        Await V5.WaitUntilAsync(Function() TryCast(Console.CollectionDisplayContainerViewModel.LKViewModelCollection, LKEventViewModelCollection)?.vmLK IsNot Nothing, "the events list read")
         Dim Card = CType(Console.CollectionDisplayContainerViewModel.RecordCardViewModel, EventViewModel)
         Card.MenuBarButtonCommand.Execute("AddRecord")
         ' Each step waits for the card's command to end too: Add clears Modified after the new event shows its service type, and Save goes on after it clears Modified.
