@@ -162,8 +162,9 @@ Partial Public Class ContactLedgerViewModelCollection
                     Dim toInvoice As DLInvoiceViewModel = DirectCast(CurrentListViewModel, DLInvoiceViewModel)
 
                     CurrentListViewModel.AllocatedBaseColour = StandardColoursEnum.ForegroundSTD
-                    ' Clears every ledger item that shares this invoice's InvoiceTransID.
-                    For Each lCLVM In Me.VmList.Where(Function(e As IContactLedgerViewModel) e.InvoiceTransID = toInvoice.InvoiceTransID)
+                    ' Clears every ledger item allocated to this invoice: its InvoiceTransID is the
+                    ' invoice's TransID, which the loop does not clear.
+                    For Each lCLVM In Me.VmList.Where(Function(e As IContactLedgerViewModel) e.InvoiceTransID = toInvoice.TransID)
                         Dim lSR As ServerReplyContext = Await lCLVM.EnsureLedgerItemLoadedAsync
                         ' A failure stops the loop, and items already cleared stay cleared.
                         If Not lSR.Success Then Return lSR

@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
 ' An invoice's allocated transactions (DLInvoiceViewModel.RelatedTransactions), read on a debtor's
-' contact card opened on its ledger as LedgerAndSLATests opens it.
+' contact card opened on its ledger as LedgerAndSLATests opens it, and unlinked by the ledger's Reset Item.
 Partial Public Class LedgerAndSLATests
 
     <Fact>
@@ -37,6 +37,34 @@ Partial Public Class LedgerAndSLATests
         Assert.Equal({Fees.TransID, Paid.TransID}, Invoice.RelatedTransactions.Select(Function(x) x.TransID).ToArray())
         Invoice.ShowRejected = True
         Assert.Equal({Fees.TransID, Paid.TransID, Refused.TransID}, Invoice.RelatedTransactions.Select(Function(x) x.TransID).ToArray())
+    End Function
+
+    <Fact>
+    Public Async Function ResetItemOnAnInvoiceUnlinksTheReceiptAllocatedToIt() As Task
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
+        Await StoreAcademicYearAsync()
+        Dim Debtor = Await StoreDebtorContactAsync("Ian Moss")
+        Dim Fees As New DLInvoiceModel With {.TransNo = 5, .Debtor = Debtor.ContactID, .TransValue = 120, .Status = "N", .InvoiceHeading = "Lessons"}
+        Using Proxy As New DLInvoiceProxy
+            Assert.True((Await Proxy.UpdateDLInvoiceModelListAsync(New List(Of DLInvoiceModel) From {Fees})).Success)
+        End Using
+        Dim Paid As New DLReceiptModel With {.TransID = Guid.NewGuid, .TransNo = 8, .TransType = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt, .Debtor = Debtor.ContactID, .TransValue = 50, .Status = "A", .InvoiceTransID = Fees.TransID}
+        Using Proxy As New DLReceiptProxy
+            Assert.True((Await Proxy.UpdateDLReceiptModelListAsync(New List(Of DLReceiptModel) From {Paid})).Success)
+        End Using
+        Await OpenCardTablesAsync()
+        Await SyncOnceAsync()
+
+        ' The invoice chosen on the card's ledger tab and Reset Item pressed: the receipt is no longer allocated to it.
+        Dim Card = Await OpenContactCardAsync(Debtor)
+        Await TabChoice.ChooseDebtorTabAsync(Card, DebtorViewModel.TabIndexEnum.TabLedger, Function() String.Join(" | ", Platform.Errors))
+        Dim Ledger = Card.ContactLedgerViewModelCollection
+        Await Ledger.SetCurrentListItemAsync(Ledger.InvoiceList.Single(Function(x) x.TransID = Fees.TransID))
+        Platform.Clear()
+        Await ToolbarAsync(Card, "ResetItem")
+
+        Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
+        Assert.Equal(Guid.Empty, Ledger.VmList.Single(Function(x) x.TransID = Paid.TransID).InvoiceTransID)
     End Function
 
 End Class
