@@ -46,30 +46,27 @@ Partial Public Class DLAdjustmentViewModel
              Me.DiscountCodeLK Is Nothing Then
         Return Nothing
       Else
-        ' The cached entry is only replaced when it exists and its ID no longer equals
-        ' DiscountCodeID. When no list item matches, the previous cached entry is returned
-        ' unchanged.
-        If Me.m_DiscountCodeID_DiscountCodeLK IsNot Nothing Then
-          ' DiscountCodeID was checked for Nothing above, so this comparison always gives True or
-          ' False here rather than Nothing.
-          If Me.m_DiscountCodeID_DiscountCodeLK.ID <> Me.DiscountCodeID Then
-            If Me.ParentCollection IsNot Nothing Then
-              ' Exit For stops at the first item with a matching ID, so duplicate IDs in the list
-              ' resolve to the earliest one.
-              For Each itm In Me.ParentCollection.DiscountCodeLK
-                If itm.ID = Me.DiscountCodeID Then
-                  Me.m_DiscountCodeID_DiscountCodeLK = itm
-                  Exit For
-                End If
-              Next
-            Else
-              For Each itm In Me.DiscountCodeLK
-                If itm.ID = Me.DiscountCodeID Then
-                  Me.m_DiscountCodeID_DiscountCodeLK = itm
-                  Exit For
-                End If
-              Next
-            End If
+        ' The list is searched when no entry is cached yet or the cached entry's ID no longer
+        ' equals DiscountCodeID. When no list item matches, the previous cached entry is returned
+        ' unchanged. DiscountCodeID was checked for Nothing above, so the comparison always gives
+        ' True or False here rather than Nothing.
+        If Me.m_DiscountCodeID_DiscountCodeLK Is Nothing OrElse Me.m_DiscountCodeID_DiscountCodeLK.ID <> Me.DiscountCodeID Then
+          If Me.ParentCollection IsNot Nothing Then
+            ' Exit For stops at the first item with a matching ID, so duplicate IDs in the list
+            ' resolve to the earliest one.
+            For Each itm In Me.ParentCollection.DiscountCodeLK
+              If itm.ID = Me.DiscountCodeID Then
+                Me.m_DiscountCodeID_DiscountCodeLK = itm
+                Exit For
+              End If
+            Next
+          Else
+            For Each itm In Me.DiscountCodeLK
+              If itm.ID = Me.DiscountCodeID Then
+                Me.m_DiscountCodeID_DiscountCodeLK = itm
+                Exit For
+              End If
+            Next
           End If
         End If
         Return Me.m_DiscountCodeID_DiscountCodeLK

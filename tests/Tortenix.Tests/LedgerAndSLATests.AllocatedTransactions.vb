@@ -4,7 +4,8 @@ Imports Tortenix.Xperios.ViewModels
 Imports Xunit
 
 ' An invoice's allocated transactions (DLInvoiceViewModel.RelatedTransactions), read on a debtor's
-' contact card opened on its ledger as LedgerAndSLATests opens it, and unlinked by the ledger's Reset Item.
+' contact card opened on its ledger as LedgerAndSLATests opens it, and unlinked by the ledger's Reset Item;
+' a credit allocated to an invoice shows its discount code.
 Partial Public Class LedgerAndSLATests
 
     <Fact>
@@ -65,6 +66,37 @@ Partial Public Class LedgerAndSLATests
 
         Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
         Assert.Equal(Guid.Empty, Ledger.VmList.Single(Function(x) x.TransID = Paid.TransID).InvoiceTransID)
+    End Function
+
+    <Fact>
+    Public Async Function CreditAllocatedToAnInvoiceShowsItsDiscountCode() As Task
+        Await PickDatabaseAsync(SignedIn:=True, Syncing:=True)
+        Await StoreAcademicYearAsync()
+        Dim Debtor = Await StoreDebtorContactAsync("Eva Hart")
+        Dim Code As New DiscountCodeModel With {.DiscountCode = "SIBLING10", .DiscountCodeDsc = "Second child", .DiscountCodeValue = 10, .Email = ""}
+        Using Proxy As New DiscountCodeProxy
+            Assert.True((Await Proxy.UpdateDiscountCodeModelAsync(Code)).Success)
+        End Using
+        Dim Fees As New DLInvoiceModel With {.TransNo = 5, .Debtor = Debtor.ContactID, .TransValue = 120, .Status = "N", .InvoiceHeading = "Lessons"}
+        Using Proxy As New DLInvoiceProxy
+            Assert.True((Await Proxy.UpdateDLInvoiceModelListAsync(New List(Of DLInvoiceModel) From {Fees})).Success)
+        End Using
+        Dim Credit As New DLAdjustmentModel With {.TransNo = 9, .TransType = XperiosEnums.TransTypeEnum.DebtorLedgerCredit, .Debtor = Debtor.ContactID,
+            .InvoiceTransID = Fees.TransID, .GoodsValue = -12, .TransDate = Date.Today, .Narrative = "Sibling discount", .DiscountCodeID = Code.DiscountCodeID}
+        Using Proxy As New DLAdjustmentProxy
+            Assert.True((Await Proxy.UpdateDLAdjustmentModelAsync(Credit)).Success)
+        End Using
+        Await OpenCardTablesAsync()
+        Await SyncOnceAsync()
+
+        ' The credit as the card's ledger tab lists it (with the ledger's lookups), its record loaded.
+        Dim Card = Await OpenContactCardAsync(Debtor)
+        Await TabChoice.ChooseDebtorTabAsync(Card, DebtorViewModel.TabIndexEnum.TabLedger, Function() String.Join(" | ", Platform.Errors))
+        Dim Adjustment = CType(Card.ContactLedgerViewModelCollection.VmList.Single(Function(x) x.TransID = Credit.TransID), DLAdjustmentViewModel)
+        Dim Loaded = Await Adjustment.EnsureLedgerItemLoadedAsync()
+        Assert.True(Loaded.Success, Loaded.ErrorContext?.Message)
+
+        Assert.Equal("SIBLING10", Adjustment.DiscountCodeID_DiscountCode)
     End Function
 
 End Class
