@@ -328,7 +328,7 @@ Public Partial Class DLInvoiceLineViewModel
            End Get
            Set(value As Boolean)
                If ChangePropertyValue(Of Boolean)(m_RemissionAllow, value, "") Then
-                   RaisePropertyChanged("RemissionAllow")
+                   RaisePropertyChanged("AllowRemissionSelection")
                End If
            End Set
        End Property
