@@ -565,7 +565,7 @@ Partial Public Class DLInvoiceLineViewModel
                     RaisePropertyChanged("SubsidyTransLineID")
                     RaisePropertyChanged("SubsidyTransLineID_Visible")
                     ' Keeps the lookup selection bound to this key in step with the new value.
-                    RaisePropertyChanged("SubsidyTransLineID_SubsidyTransLineIDLK")
+                    RaisePropertyChanged("SubsidyTransLineID_DLInvoiceLineLK")
 
                 End If
 

@@ -62,7 +62,8 @@ Partial Public Class DLInvoiceLineViewModel
                 If m_SubsidyTransLineID_DLInvoiceLineLK Is Nothing OrElse m_SubsidyTransLineID_DLInvoiceLineLK.ID <> SubsidyTransLineID Then
                     ' The load runs on a task that is not awaited. This getter returns the
                     ' cache as it stands at this moment, which can be Nothing or the
-                    ' previously linked line. The loaded line becomes visible on a later read.
+                    ' previously linked line. Once the line is held, the bindings are told, so
+                    ' every SubsidyTransLineID_ field is read again from it.
                     Dim requestedID = SubsidyTransLineID
                     System.Threading.Tasks.Task.Run(Async Function() As Task
                                                         Dim LK_DLInvoiceLinesCollection = Await RuntimeData.GetLKDLInvoiceLines(False)
@@ -72,6 +73,7 @@ Partial Public Class DLInvoiceLineViewModel
                                                         If LK_DLInvoiceLinesCollection.ContainsKey(requestedID) = True Then
                                                             If SubsidyTransLineID = requestedID AndAlso (m_SubsidyTransLineID_DLInvoiceLineLK Is Nothing OrElse m_SubsidyTransLineID_DLInvoiceLineLK.ID <> requestedID) Then
                                                                 m_SubsidyTransLineID_DLInvoiceLineLK = LK_DLInvoiceLinesCollection(requestedID)
+                                                                RaisePropertyChanged("")
                                                             End If
                                                             Return
                                                         End If
@@ -87,6 +89,7 @@ Partial Public Class DLInvoiceLineViewModel
                                                             loadedLK.Data = rtnDLInvoiceLine.Data
                                                             If SubsidyTransLineID = requestedID AndAlso (m_SubsidyTransLineID_DLInvoiceLineLK Is Nothing OrElse m_SubsidyTransLineID_DLInvoiceLineLK.ID <> requestedID) Then
                                                                 m_SubsidyTransLineID_DLInvoiceLineLK = loadedLK
+                                                                RaisePropertyChanged("")
                                                             End If
                                                         End If
                                                     End Function)

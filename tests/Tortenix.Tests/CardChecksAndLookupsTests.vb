@@ -6,9 +6,9 @@ Imports Xunit
 
 ' The consultation event's and the message content template's save checks, the message's email
 ' preview, the ledger adjustment's load, the study member's save, the journal's invoice lookup, the
-' membership's invitation lookup, the membership's fee reaching its card and the group card's
-' delete, each run from 013's view models against the data server's stand-in with the customer's
-' database picked; and a service request's venue tick box.
+' membership's invitation lookup, an invoice line's subsidy line lookup, the membership's fee
+' reaching its card and the group card's delete, each run from 013's view models against the data
+' server's stand-in with the customer's database picked; and a service request's venue tick box.
 <Collection("LocalDatabase")>
 Public Class CardChecksAndLookupsTests
     Inherits XperiosStandInTests
@@ -255,6 +255,33 @@ Public Class CardChecksAndLookupsTests
             End Using
         End Using
         Assert.True(Platform.Errors.IsEmpty, String.Join(" | ", Platform.Errors))
+    End Function
+
+    ''' <summary>
+    ''' An invoice line linked to a subsidised line, its subsidy line field read once for display:
+    ''' the line is told when the subsidised line's lookup has loaded in the background.
+    ''' </summary>
+    <Fact>
+    Public Async Function InvoiceLineIsToldWhenItsSubsidyLineHasLoaded() As Task
+        Await PickDatabaseAsync()
+        Dim Subsidised As New DLInvoiceLineModel With {.TransID = Guid.NewGuid, .TransLineNo = 3, .Narrative = "Lessons"}
+        Using Proxy As New DLInvoiceLineProxy
+            Assert.True(Proxy.ValidateLocalTable().Success)
+            Dim Cached = Await Proxy.UpdateDLInvoiceLineListToSyncAsync(True, {Subsidised}.ToList)
+            Assert.True(Cached.Success, Cached.ErrorContext?.Message)
+        End Using
+        Dim Line As New DLInvoiceLineViewModel(Nothing, False, New DLInvoiceLineModel With {.TransID = Subsidised.TransID, .TransLineNo = 4, .SubsidyTransLineID = Subsidised.TransLineID})
+        Dim Told As New Concurrent.ConcurrentQueue(Of String)
+        AddHandler Line.PropertyChanged, Sub(Sender, e) Told.Enqueue(e.PropertyName)
+
+        Dim Shown = Line.SubsidyTransLineID_TransLineNo
+        Dim Deadline = Date.Now.AddSeconds(10)
+        Do Until Told.Any(Function(x) x = "" OrElse x = NameOf(Line.SubsidyTransLineID_TransLineNo))
+            Assert.True(Date.Now < Deadline, "The line was not told that its subsidy line had loaded: " & String.Join(" | ", Platform.Errors))
+            Await Task.Delay(50)
+        Loop
+
+        Assert.Equal(3, Line.SubsidyTransLineID_TransLineNo)
     End Function
 
 End Class
