@@ -14,9 +14,9 @@ Partial Public Class DLInvoiceLineViewModel
 			'----- Include a validation check to prevent problems after the class has been dropped in the designer.
 			If Bootstrapper.IsDesignMode = True Then Return Nothing
 			' With no linked pupil the null-conditional gives a Boolean? with no value, which
-			' is then returned as a plain Boolean; the return type cannot tell "no pupil"
+			' is then returned as False; the return type cannot tell "no pupil"
 			' apart from "not premium".
-			Return PupilID_PupilLK?.PupilPremium
+			Return If(PupilID_PupilLK?.PupilPremium, False)
 		End Get
 	End Property
 	''' <summary>
@@ -402,7 +402,7 @@ Partial Public Class DLInvoiceLineViewModel
 			If Bootstrapper.IsDesignMode = True Then Return Nothing
 			' As with PupilPremium, the Boolean return type cannot tell a missing pupil apart
 			' from consent not given.
-			Return PupilID_PupilLK?.ConsentGiven1
+			Return If(PupilID_PupilLK?.ConsentGiven1, False)
 		End Get
 	End Property
 	Public ReadOnly Property PupilID_ConsentGiven1_Label As String
@@ -439,7 +439,7 @@ Partial Public Class DLInvoiceLineViewModel
 		Get
 			'----- Include a validation check to prevent problems after the class has been dropped in the designer.
 			If Bootstrapper.IsDesignMode = True Then Return Nothing
-			Return PupilID_PupilLK?.ConsentGiven2
+			Return If(PupilID_PupilLK?.ConsentGiven2, False)
 		End Get
 	End Property
 	Public ReadOnly Property PupilID_ConsentGiven2_Label As String
@@ -474,7 +474,7 @@ Partial Public Class DLInvoiceLineViewModel
 		Get
 			'----- Include a validation check to prevent problems after the class has been dropped in the designer.
 			If Bootstrapper.IsDesignMode = True Then Return Nothing
-			Return PupilID_PupilLK?.ConsentGiven3
+			Return If(PupilID_PupilLK?.ConsentGiven3, False)
 		End Get
 	End Property
 	Public ReadOnly Property PupilID_ConsentGiven3_Label As String
@@ -509,7 +509,7 @@ Partial Public Class DLInvoiceLineViewModel
 		Get
 			'----- Include a validation check to prevent problems after the class has been dropped in the designer.
 			If Bootstrapper.IsDesignMode = True Then Return Nothing
-			Return PupilID_PupilLK?.ConsentGiven4
+			Return If(PupilID_PupilLK?.ConsentGiven4, False)
 		End Get
 	End Property
 	Public ReadOnly Property PupilID_ConsentGiven4_Label As String
@@ -544,7 +544,7 @@ Partial Public Class DLInvoiceLineViewModel
 		Get
 			'----- Include a validation check to prevent problems after the class has been dropped in the designer.
 			If Bootstrapper.IsDesignMode = True Then Return Nothing
-			Return PupilID_PupilLK?.ConsentGiven5
+			Return If(PupilID_PupilLK?.ConsentGiven5, False)
 		End Get
 	End Property
 	Public ReadOnly Property PupilID_ConsentGiven5_Label As String
@@ -579,7 +579,7 @@ Partial Public Class DLInvoiceLineViewModel
 		Get
 			'----- Include a validation check to prevent problems after the class has been dropped in the designer.
 			If Bootstrapper.IsDesignMode = True Then Return Nothing
-			Return PupilID_PupilLK?.ConsentGiven6
+			Return If(PupilID_PupilLK?.ConsentGiven6, False)
 		End Get
 	End Property
 	Public ReadOnly Property PupilID_ConsentGiven6_Label As String

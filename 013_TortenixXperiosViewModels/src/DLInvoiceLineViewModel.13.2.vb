@@ -314,7 +314,7 @@ Partial Public Class DLInvoiceLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return PupilID_PupilLK?.BlockAllCommunication
+                Return If(PupilID_PupilLK?.BlockAllCommunication, False)
             End If
         End Get
     End Property
@@ -356,7 +356,7 @@ Partial Public Class DLInvoiceLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return PupilID_PupilLK?.Archive
+                Return If(PupilID_PupilLK?.Archive, False)
             End If
         End Get
     End Property
@@ -393,7 +393,7 @@ Partial Public Class DLInvoiceLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return PupilID_PupilLK?.Contact2IncludeInCorrespondence
+                Return If(PupilID_PupilLK?.Contact2IncludeInCorrespondence, False)
             End If
         End Get
     End Property
@@ -429,7 +429,7 @@ Partial Public Class DLInvoiceLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return PupilID_PupilLK?.MatureStudent
+                Return If(PupilID_PupilLK?.MatureStudent, False)
             End If
         End Get
     End Property
@@ -588,7 +588,7 @@ Partial Public Class DLInvoiceLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return PupilID_PupilLK?.FSM
+                Return If(PupilID_PupilLK?.FSM, False)
             End If
         End Get
     End Property

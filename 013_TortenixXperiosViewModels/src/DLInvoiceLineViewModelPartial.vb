@@ -312,7 +312,7 @@ Partial Public Class DLInvoiceLineViewModel
                 ' PupilID_SchoolYearOffset_Visible and hide the field.
                 Return 1
             End If
-            Return PupilID_PupilLK?.SchoolYearOffset
+            Return If(PupilID_PupilLK?.SchoolYearOffset, 0)
         End Get
     End Property
 #End Region

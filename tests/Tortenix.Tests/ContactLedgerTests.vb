@@ -238,6 +238,19 @@ Public Class ContactLedgerTests
     End Function
 
     <Fact>
+    Public Async Function LineAddedInThePostInvoiceDialogReadsItsPupilFieldsWithNoPupil() As Task
+        Dim Opened = Await OpenPostInvoiceAsync()
+        Dim Lines = Opened.Dialog.PostDLInvoiceViewModel.DLInvoiceLineViewModelCollection
+        Await Opened.Dialog.MenuBarButtonCommandExecuteAsync("AddLine")
+        Await UntilAsync(Function() Lines.VmList.Count > 0 AndAlso Lines.CurrentListViewModel Is Lines.VmList.Last(), "No line was added")
+        Dim Added = CType(Lines.CurrentListViewModel, DLInvoiceLineViewModel)
+
+        ' The new line has no pupil: its pupil fields read as empty.
+        Assert.Null(Added.PupilID)
+        Assert.Equal((0, False, False), (Added.PupilID_SchoolYearOffset, Added.PupilID_PupilPremium, Added.PupilID_Archive))
+    End Function
+
+    <Fact>
     Public Async Function PostInvoiceWithNoHeadingIsRefusedAndStoresNothing() As Task
         Dim Opened = Await OpenPostInvoiceAsync()
         Opened.Dialog.PostDLInvoiceViewModel.TransValue = 75
