@@ -278,11 +278,11 @@ Public Class DiaryTeacherViewModel
         End Get
         Set(ByVal value As Boolean)
 
-            ' Contract payment selects the primary contract only, and Nothing if there is
-            ' none. Ad hoc payment clears the contract.
+            ' Contract payment selects the primary contract, falling back to the teacher's first
+            ' one, and Nothing if there is none. Ad hoc payment clears the contract.
             If value Then
                 PaymentType = "C"
-                LKTeacherContractViewModel = (From x In FilteredTeacherContractLK Where x.PrimaryContract = True).FirstOrDefault
+                LKTeacherContractViewModel = If((From x In FilteredTeacherContractLK Where x.PrimaryContract = True).FirstOrDefault, FilteredTeacherContractLK.FirstOrDefault)
             Else
                 PaymentType = "A"
                 LKTeacherContractViewModel = Nothing

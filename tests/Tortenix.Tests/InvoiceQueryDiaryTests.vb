@@ -204,3 +204,39 @@ Partial Public Class ActivityPlanAndImportTests
     End Function
 
 End Class
+
+' A teacher row of the diary entry editor (EditDiaryInfoViewModel's Add Teacher), with the teacher
+' and contract lookups that the schedule hands the editor (ActivityPlanViewModelCollection).
+<Collection("LocalDatabase")>
+Public Class DiaryTeacherTests
+    Inherits XperiosStandInTests
+
+    Public Sub New()
+        MyBase.New("diaryteacher", 810000)
+    End Sub
+
+    <Fact>
+    Public Async Function ChoosingATeacherWithNoPrimaryContractTakesItsFirstContract() As Task
+        Dim Adams As New LKTeacherModel With {.TeacherID = Guid.NewGuid, .FirstName = "Ann", .LastName = "Adams"}
+        Dim Baker As New LKTeacherModel With {.TeacherID = Guid.NewGuid, .FirstName = "Ben", .LastName = "Baker"}
+        Dim Hourly As New LKTeacherContractViewModel With {.LKTeacherContractModel = New LKTeacherContractModel With {.TeacherContract = Guid.NewGuid, .TeacherID = Baker.TeacherID, .PrimaryContract = False}}
+        ' The schedule's editor, on the contact card shown in the console's display container.
+        Await PickDatabaseAsync()
+        Dim Contact As New ContactViewModel
+        Contact.SetRootViewModel(Contact)
+        Contact.InitialiseViewModel()
+        Contact.SetDisplayContainerViewModel(New DisplayContainerViewModel)
+        Dim Editor As New EditDiaryInfoViewModel(Contact, Contact.ActivityPlanViewModelCollection) With {
+            .TeacherLK = {Adams, Baker}.Select(Function(t) New LKTeacherViewModel With {.LKTeacherModel = t}).ToList,
+            .TeacherContractLK = New List(Of LKTeacherContractViewModel) From {Hourly},
+            .TaskResultLK = New List(Of LKTaskResultViewModel)}
+        Await Editor.ProcessCommandAsync("AddTeacher")
+        Dim Row = Editor.DiaryTeacherList.Single()
+
+        Row.LKTeacherViewModel = Editor.AvailableTeacherLK.Single(Function(t) t.ID = Baker.TeacherID)
+
+        Assert.Same(Hourly, Row.LKTeacherContractViewModel)
+        Assert.True(Row.IsContract)
+    End Function
+
+End Class
