@@ -82,9 +82,9 @@ Partial Public Class DiaryViewModelCollection
     Public Async Function GetDiaryByVenueYearMonthLookupAsync(ByVal VenueID As Guid, ByVal Year As Integer, ByVal Month As Integer) As Task(Of ServerReplyContext)
         Dim lResult As New ServerReplyContext
 
-        'DONE: CAL0000000007: Check if we already have loaded records for the selected month (year + month)
+        'DONE: CAL0000000007: Check if we already have loaded records of this owner for the selected month (year + month)
         'DONE: CAL0000000007: this will maybe work with any request for a timeframe to avoid multiple loadings of the same month
-        If MonthsLoaded.Contains(String.Concat(CStr(Year), CStr(Month))) Then
+        If MonthsLoaded.Contains(String.Concat(VenueID.ToString, CStr(Year), CStr(Month))) Then
             '-- NOTHING TO DO: ALREADY LOADED
         Else
             Dim lLoadLookupsResult = Await LoadLookupsAsync()
@@ -115,7 +115,7 @@ Partial Public Class DiaryViewModelCollection
 
             ' The month is marked only after a successful load. On failure the method returns
             ' early, so the next call tries again.
-            MonthsLoaded.Add(String.Concat(CStr(Year), CStr(Month)))
+            MonthsLoaded.Add(String.Concat(VenueID.ToString, CStr(Year), CStr(Month)))
         End If
         Return lResult
     End Function
@@ -130,9 +130,9 @@ Partial Public Class DiaryViewModelCollection
     Public Async Function GetDiaryByTeacherYearMonthLookupAsync(ByVal TeacherID As Guid, ByVal Year As Integer, ByVal Month As Integer) As Task(Of ServerReplyContext)
         Dim lResult As New ServerReplyContext
 
-        'DONE: CAL0000000007: Check if we already have loaded records for the selected month (year + month)
+        'DONE: CAL0000000007: Check if we already have loaded records of this owner for the selected month (year + month)
         'DONE: CAL0000000007: this will maybe work with any request for a timeframe to avoid multiple loadings of the same month
-        If MonthsLoaded.Contains(Year & Month) Then
+        If MonthsLoaded.Contains(TeacherID.ToString & Year & Month) Then
             '-- NOTHING TO DO: ALREADY LOADED
         Else
             Dim lLoadLookupsResult = Await LoadLookupsAsync()
@@ -155,7 +155,7 @@ Partial Public Class DiaryViewModelCollection
 
             ' The month is marked only after a successful load. On failure the method returns
             ' early, so the next call tries again.
-            MonthsLoaded.Add(Year & Month)
+            MonthsLoaded.Add(TeacherID.ToString & Year & Month)
         End If
         Return lResult
     End Function
@@ -166,7 +166,7 @@ Partial Public Class DiaryViewModelCollection
     Public Async Function GetDiaryByGroupYearMonthLookupAsync(ByVal GroupID As Guid, ByVal Year As Integer, ByVal Month As Integer) As Task(Of ServerReplyContext)
         Dim lResult As New ServerReplyContext
 
-        If MonthsLoaded.Contains(Year & Month) Then
+        If MonthsLoaded.Contains(GroupID.ToString & Year & Month) Then
             '-- NOTHING TO DO: ALREADY LOADED
         Else
             Dim lLoadLookupsResult = Await LoadLookupsAsync()
@@ -187,7 +187,7 @@ Partial Public Class DiaryViewModelCollection
                 End If
             Next
 
-            MonthsLoaded.Add(Year & Month)
+            MonthsLoaded.Add(GroupID.ToString & Year & Month)
         End If
         Return lResult
     End Function
@@ -198,7 +198,7 @@ Partial Public Class DiaryViewModelCollection
     Public Async Function GetDiaryByEventIDYearMonthLookupAsync(ByVal EventID As Guid, ByVal Year As Integer, ByVal Month As Integer) As Task(Of ServerReplyContext)
         Dim lResult As New ServerReplyContext
 
-        If MonthsLoaded.Contains(Year & Month) Then
+        If MonthsLoaded.Contains(EventID.ToString & Year & Month) Then
             '-- NOTHING TO DO: ALREADY LOADED
         Else
             Dim lLoadLookupsResult = Await LoadLookupsAsync()
@@ -219,7 +219,7 @@ Partial Public Class DiaryViewModelCollection
                 End If
             Next
 
-            MonthsLoaded.Add(Year & Month)
+            MonthsLoaded.Add(EventID.ToString & Year & Month)
         End If
         Return lResult
     End Function

@@ -205,6 +205,48 @@ Partial Public Class ActivityPlanAndImportTests
 
 End Class
 
+' A schedule's diary months (DiaryViewModelCollection's Get...YearMonthLookupAsync, which the
+' schedule's Load...DiaryForDateRangeAsync call month by month) read from the picked database's
+' local cache, and the entries they load.
+<Collection("LocalDatabase")>
+Public Class DiaryMonthLoadTests
+    Inherits XperiosStandInTests
+
+    Public Sub New()
+        MyBase.New("diarymonth", 800000)
+    End Sub
+
+    ''' <summary>
+    ''' A contact card's diary, with one lesson in October 2025 stored for each of Owners (as the
+    ''' sync stores them).
+    ''' </summary>
+    Private Async Function StoreLessonsAsync(ParamArray Owners As Guid()) As Task(Of DiaryViewModelCollection)
+        Await PickDatabaseAsync()
+        CreateLocalTables()
+        Using Proxy As New DiaryProxy
+            Dim Synced = Await Proxy.UpdateDiaryListToSyncAsync(True, Owners.Select(Function(o) New DiaryModel With {.Owner = o, .ContactCategory = XperiosEnums.ContactCategoryEnum.School,
+                .StartDateTime = New Date(2025, 10, 13, 16, 0, 0), .Duration = 30}).ToList)
+            Assert.True(Synced.Success, Synced.ErrorContext?.Message)
+        End Using
+        Dim Contact As New ContactViewModel
+        Contact.SetRootViewModel(Contact)
+        Contact.InitialiseViewModel()
+        Return Contact.DiaryViewModelCollection
+    End Function
+
+    <Fact>
+    Public Async Function AMonthLoadedForOneVenueIsStillLoadedForAnother() As Task
+        Dim Hall = Guid.NewGuid, School = Guid.NewGuid
+        Dim Diary = Await StoreLessonsAsync(Hall, School)
+
+        Assert.True((Await Diary.GetDiaryByVenueYearMonthLookupAsync(Hall, 2025, 10)).Success)
+        Assert.True((Await Diary.GetDiaryByVenueYearMonthLookupAsync(School, 2025, 10)).Success)
+
+        Assert.Equal({Hall, School}.OrderBy(Function(x) x), Diary.VmList.Select(Function(x) x.Owner).OrderBy(Function(x) x))
+    End Function
+
+End Class
+
 ' A teacher row of the diary entry editor (EditDiaryInfoViewModel's Add Teacher), with the teacher
 ' and contract lookups that the schedule hands the editor (ActivityPlanViewModelCollection).
 <Collection("LocalDatabase")>
