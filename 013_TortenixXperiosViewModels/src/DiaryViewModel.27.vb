@@ -135,7 +135,7 @@ Partial Public Class DiaryViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return TuitionApplicant_TuitionApplicantLK?.Bursary2Amt
+                Return If(TuitionApplicant_TuitionApplicantLK?.Bursary2Amt, 0D)
             End If
         End Get
     End Property
@@ -349,7 +349,7 @@ Partial Public Class DiaryViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return TuitionApplicant_TuitionApplicantLK?.Discount
+                Return If(TuitionApplicant_TuitionApplicantLK?.Discount, 0D)
             End If
         End Get
     End Property

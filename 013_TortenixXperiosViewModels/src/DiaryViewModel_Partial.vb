@@ -553,7 +553,7 @@ Partial Public Class DiaryViewModel
 #If CLIENT Then
             ' Design mode shows the box unticked.
             If (Bootstrapper.IsDesignMode) Then Return False
-            Return Me.TuitionApplicant_TuitionApplicantLK?.HireRequired
+            Return If(Me.TuitionApplicant_TuitionApplicantLK?.HireRequired, False)
 #Else
             Return Nothing
 #End If
@@ -723,7 +723,7 @@ Partial Public Class DiaryViewModel
         Get
 #If CLIENT Then
             If (Bootstrapper.IsDesignMode) Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Me.TuitionApplicant_TuitionApplicantLK?.Activity
+            Return If(Me.TuitionApplicant_TuitionApplicantLK?.Activity, Guid.Empty)
 #Else
             Return Nothing
 #End If
@@ -1001,7 +1001,7 @@ Partial Public Class DiaryViewModel
 #If CLIENT Then
             ' Design mode shows an amount of 1.
             If (Bootstrapper.IsDesignMode) Then Return 1
-            Return Me.TuitionApplicant_TuitionApplicantLK?.Bursary1Amt
+            Return If(Me.TuitionApplicant_TuitionApplicantLK?.Bursary1Amt, 0D)
 #Else
             Return Nothing
 #End If

@@ -245,6 +245,16 @@ Public Class DiaryMonthLoadTests
         Assert.Equal({Hall, School}.OrderBy(Function(x) x), Diary.VmList.Select(Function(x) x.Owner).OrderBy(Function(x) x))
     End Function
 
+    <Fact>
+    Public Async Function ALessonWithNoApplicantShowsNoApplicantAmounts() As Task
+        Dim Hall = Guid.NewGuid
+        Dim Diary = Await StoreLessonsAsync(Hall)
+        Assert.True((Await Diary.GetDiaryByVenueYearMonthLookupAsync(Hall, 2025, 10)).Success)
+        Dim Lesson = Diary.VmList.Single()
+
+        Assert.Equal((0D, 0D), (Lesson.TuitionApplicant_Discount, Lesson.TuitionApplicant_Bursary2Amt))
+    End Function
+
 End Class
 
 ' A teacher row of the diary entry editor (EditDiaryInfoViewModel's Add Teacher), with the teacher
