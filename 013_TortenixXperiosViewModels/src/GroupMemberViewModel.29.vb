@@ -1072,7 +1072,7 @@ Partial Public Class GroupMemberViewModel
             Else
                 ' This value comes from ProgressedFrom_GroupMemberLK, a separate lookup from
                 ' GroupID_GroupLK used by the group fields above.
-                Return Me.ProgressedFrom_GroupMemberLK?.GroupID
+                Return If(Me.ProgressedFrom_GroupMemberLK?.GroupID, Guid.Empty)
             End If
         End Get
     End Property

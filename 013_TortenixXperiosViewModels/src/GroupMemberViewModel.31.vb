@@ -116,7 +116,7 @@ Partial Public Class GroupMemberViewModel
             ' The sample date 01-Jan-2000 formats as "01-Jan-00" under the dd-MMM-yy pattern in an
             ' English UI culture.
             If Bootstrapper.IsDesignMode Then Return "01-Jan-2000"
-            Return ProgressedFrom_GroupMemberLK?.ApplicationDateTime
+            Return If(ProgressedFrom_GroupMemberLK?.ApplicationDateTime, Date.MinValue)
         End Get
     End Property
     ''' <summary>
@@ -583,7 +583,7 @@ Partial Public Class GroupMemberViewModel
             ' Design mode returns 1 rather than 0, so the sample passes the non-zero check below
             ' and the field shows in Normal mode.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return ProgressedFrom_GroupMemberLK?.Bursary1Amt
+            Return If(ProgressedFrom_GroupMemberLK?.Bursary1Amt, 0D)
         End Get
     End Property
     ''' <summary>
@@ -648,7 +648,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' The sample 1 is non-zero, so the design preview shows this field.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return ProgressedFrom_GroupMemberLK?.Bursary2Amt
+            Return If(ProgressedFrom_GroupMemberLK?.Bursary2Amt, 0D)
         End Get
     End Property
     Public ReadOnly Property ProgressedFrom_Bursary2Amt_Formatted As String
@@ -807,7 +807,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' The sample 1 is non-zero, so the design preview shows this field.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return ProgressedFrom_GroupMemberLK?.Discount
+            Return If(ProgressedFrom_GroupMemberLK?.Discount, 0D)
         End Get
     End Property
     Public ReadOnly Property ProgressedFrom_Discount_Formatted As String

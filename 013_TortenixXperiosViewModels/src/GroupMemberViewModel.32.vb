@@ -653,7 +653,7 @@ Partial Public Class GroupMemberViewModel
             End If
             ' The value comes through the same lookup as the other fields. The return type
             ' cannot carry "no value", so _Visible has no HasValue test to make.
-            Return Me.ProgressedFrom_GroupMemberLK?.VATCode
+            Return If(Me.ProgressedFrom_GroupMemberLK?.VATCode, Guid.Empty)
         End Get
     End Property
 
@@ -751,7 +751,7 @@ Partial Public Class GroupMemberViewModel
             End If
             ' The ID of the service type. The readable name is in
             ' ProgressedFrom_ServiceTypeDsc.
-            Return Me.ProgressedFrom_GroupMemberLK?.ServiceType
+            Return If(Me.ProgressedFrom_GroupMemberLK?.ServiceType, Guid.Empty)
         End Get
     End Property
 
@@ -846,7 +846,7 @@ Partial Public Class GroupMemberViewModel
                 Return 1
             End If
             ' Read from the same lookup as the other fields.
-            Return Me.ProgressedFrom_GroupMemberLK?.ServiceTypeCategory
+            Return If(Me.ProgressedFrom_GroupMemberLK?.ServiceTypeCategory, CByte(0))
         End Get
     End Property
 
@@ -892,7 +892,7 @@ Partial Public Class GroupMemberViewModel
                 Return False
             End If
             ' Read from the same lookup as the other fields.
-            Return Me.ProgressedFrom_GroupMemberLK?.UseOfferProcess
+            Return If(Me.ProgressedFrom_GroupMemberLK?.UseOfferProcess, False)
         End Get
     End Property
 

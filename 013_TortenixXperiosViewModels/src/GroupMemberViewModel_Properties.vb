@@ -474,7 +474,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property ProgressedFrom_GroupID As Guid
         Get
             If Bootstrapper.IsDesignMode Then : Return Guid.Parse("00000000-0000-0000-0000-000000000000") : End If
-            Return ProgressedFrom_GroupMemberLK?.GroupID
+            Return If(ProgressedFrom_GroupMemberLK?.GroupID, Guid.Empty)
         End Get
     End Property
     Public ReadOnly Property ProgressedFrom_GroupID_Label As String
