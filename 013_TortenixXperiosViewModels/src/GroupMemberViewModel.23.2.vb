@@ -68,9 +68,10 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
     Private Sub LoadTerm2InvoiceLineID_DLInvoiceLineLK()
-        ' Assigning through the property runs the setter, so the ID check and the Modified
-        ' flagging apply to the loaded lookup as well.
-        Term2InvoiceLineID_DLInvoiceLineLK = LKDLInvoiceLineViewModel.Current(Term2InvoiceLineID).Result
+        ' The loaded lookup goes into the cache, not through the setter, so a load that finishes
+        ' after Term2InvoiceLineID has changed does not write its older ID back or mark the
+        ' record modified; the getter sees the mismatch and loads the current line.
+        m_Term2InvoiceLineID_DLInvoiceLineLK = LKDLInvoiceLineViewModel.Current(Term2InvoiceLineID).Result
 
     End Sub
 
@@ -89,8 +90,8 @@ Partial Public Class GroupMemberViewModel
             ElseIf m_Term2InvoiceLineID_DLInvoiceLineLK Is Nothing OrElse
                         m_Term2InvoiceLineID_DLInvoiceLineLK.ID <> Term2InvoiceLineID Then
                 ' This load is not awaited, so this call still returns the old or empty lookup.
-                ' The fresh one arrives later, when LoadTerm2InvoiceLineID_DLInvoiceLineLK assigns
-                ' it through the setter.
+                ' The fresh one arrives later, when LoadTerm2InvoiceLineID_DLInvoiceLineLK stores
+                ' it in the cache.
                 Task.Run(Sub()
                              LoadTerm2InvoiceLineID_DLInvoiceLineLK()
 

@@ -1,10 +1,11 @@
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels
+Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 Imports Xunit
 
-' A group membership's card fields read from its lookups (the earlier membership's), against the
-' data server's stand-in.
+' A group membership's card fields read from its lookups (the earlier membership's, the term
+' invoice lines'), against the data server's stand-in and the local lookup store.
 <Collection("LocalDatabase")>
 Public Class GroupMemberCardTests
     Inherits XperiosStandInTests
@@ -32,6 +33,43 @@ Public Class GroupMemberCardTests
         Assert.False(Member.ProgressedFrom_UseOfferProcess)
         Assert.Equal(Date.MinValue, Member.ProgressedFrom_ApplicationDateTime)
         Assert.Equal(0D, Member.ProgressedFrom_Bursary1Amt + Member.ProgressedFrom_Bursary2Amt + Member.ProgressedFrom_Discount)
+    End Function
+
+    <Fact>
+    Public Async Function Term2LineLoadFinishingAfterTheLineIsChangedKeepsTheNewLine() As Task
+        Await PickDatabaseAsync()
+        Dim First As New DLInvoiceLineModel With {.TransLineID = Guid.NewGuid}
+        Dim Second As New DLInvoiceLineModel With {.TransLineID = Guid.NewGuid}
+        Using Proxy As New DLInvoiceLineProxy
+            Dim Validated = Proxy.ValidateLocalTable()
+            Assert.True(Validated.Success, Validated.ErrorContext?.Message)
+            Dim Synced = Await Proxy.UpdateDLInvoiceLineListToSyncAsync(True, {First, Second}.ToList)
+            Assert.True(Synced.Success, Synced.ErrorContext?.Message)
+        End Using
+        Dim Member = NewMember(New GroupMemberModel With {.GroupMemberID = Guid.NewGuid, .Status = "A", .Term2InvoiceLineID = First.TransLineID})
+
+        ' The first line's load starts while the local database is busy (another reader holds
+        ' its connections), and the user picks the second line before that load finishes.
+        Threading.Monitor.Enter(LocalDatabase.DatabaseConnectionLock)
+        Try
+            Assert.Null(Member.Term2InvoiceLineID_DLInvoiceLineLK)
+            Threading.Thread.Sleep(1000)
+            Member.Term2InvoiceLineID = Second.TransLineID
+        Finally
+            Threading.Monitor.Exit(LocalDatabase.DatabaseConnectionLock)
+        End Try
+        ' The first line's load, free again, finishes within moments.
+        Dim Deadline = Date.Now.AddSeconds(3)
+        Do Until Member.Term2InvoiceLineID <> Second.TransLineID OrElse Date.Now > Deadline
+            Await Task.Delay(50)
+        Loop
+        Assert.Equal(New Guid?(Second.TransLineID), Member.Term2InvoiceLineID)
+        ' The card then shows the second line.
+        Deadline = Date.Now.AddSeconds(10)
+        Do Until Member.Term2InvoiceLineID_DLInvoiceLineLK?.ID = Second.TransLineID OrElse Date.Now > Deadline
+            Await Task.Delay(100)
+        Loop
+        Assert.Equal(Second.TransLineID, Member.Term2InvoiceLineID_DLInvoiceLineLK?.ID)
     End Function
 
 End Class
