@@ -64,7 +64,7 @@ Public Partial Class GroupMemberViewModel
         ' The diary list is built once; the loaded flag is set only after every plan year
         ' succeeds, so a failed run is retried on the next call.
         If Not Me.IsPupilDiaryLoaded AndAlso Me.ParentCollection.DiaryViewModelCollection IsNot Nothing Then
-            Dim currentYear As LKAcademicYearViewModel = (From year In Me.AvailableAcademicYearLK Where "Value" = "Current").FirstOrDefault
+            Dim currentYear As LKAcademicYearViewModel = (From year In Me.AvailableAcademicYearLK Where year.AcademicYearNo = XperiosViewModel.CurrentAcademicYearNo).FirstOrDefault
             Me.DiaryListFilterList = New List(Of KeyValuePair(Of Guid, String))
             resp = Await Me.ParentCollection.ActivityPlanViewModelCollection.GetActivityPlanLookupsForGroupAsync(Me.GroupID)
             ' A failed plan lookup load is reported but does not stop the loop over the plans
