@@ -117,7 +117,7 @@ Partial Public Class GroupMemberViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return 1
 
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.SiblingDiscount
+            Return If(Term1InvoiceLineID_DLInvoiceLineLK?.SiblingDiscount, 0D)
         End Get
     End Property
 
@@ -190,7 +190,7 @@ End Property
         Get
             If Bootstrapper.IsDesignMode Then Return 1
 
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.MultiDiscount
+            Return If(Term1InvoiceLineID_DLInvoiceLineLK?.MultiDiscount, 0D)
         End Get
     End Property
 
@@ -257,7 +257,7 @@ End Property
         Get
             If Bootstrapper.IsDesignMode Then Return 1
 
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.Discount
+            Return If(Term1InvoiceLineID_DLInvoiceLineLK?.Discount, 0D)
         End Get
     End Property
 
@@ -324,7 +324,7 @@ End Property
         Get
             If Bootstrapper.IsDesignMode Then Return 1
 
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.DeliveryCharge
+            Return If(Term1InvoiceLineID_DLInvoiceLineLK?.DeliveryCharge, 0D)
         End Get
     End Property
 
@@ -391,7 +391,7 @@ End Property
         Get
             If Bootstrapper.IsDesignMode Then Return 1
 
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.GoodsValue
+            Return If(Term1InvoiceLineID_DLInvoiceLineLK?.GoodsValue, 0D)
         End Get
     End Property
 
@@ -457,7 +457,7 @@ End Property
         Get
             If Bootstrapper.IsDesignMode Then Return 1
 
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.VATValue
+            Return If(Term1InvoiceLineID_DLInvoiceLineLK?.VATValue, 0D)
         End Get
     End Property
 
@@ -580,7 +580,7 @@ End Property
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.LedgerCode
+            Return If(Term1InvoiceLineID_DLInvoiceLineLK?.LedgerCode, Guid.Empty)
         End Get
     End Property
 
@@ -627,7 +627,7 @@ End Property
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.ServiceType
+            Return If(Term1InvoiceLineID_DLInvoiceLineLK?.ServiceType, Guid.Empty)
         End Get
     End Property
 
@@ -673,7 +673,7 @@ End Property
         Get
             If Bootstrapper.IsDesignMode Then Return 0
 
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.SourceType
+            Return If(Term1InvoiceLineID_DLInvoiceLineLK?.SourceType, CByte(0))
         End Get
     End Property
 

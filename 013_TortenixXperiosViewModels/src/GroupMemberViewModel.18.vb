@@ -342,7 +342,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term2InvoiceLineID_TransID As Guid
         Get
             If IsDesignMode() Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.TransID
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.TransID, Guid.Empty)
         End Get
 
     End Property
@@ -395,7 +395,7 @@ Partial Public Class GroupMemberViewModel
             ' The design-mode value of 1 is nonzero, so the field stays visible in the designer
             ' under the View-mode rule.
             If IsDesignMode() Then Return 1
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.TransLineNo
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.TransLineNo, 0)
         End Get
 
     End Property
@@ -448,7 +448,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term2InvoiceLineID_VATCode As Guid
         Get
             If IsDesignMode() Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.VATCode
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.VATCode, Guid.Empty)
         End Get
 
     End Property
@@ -500,7 +500,7 @@ Partial Public Class GroupMemberViewModel
             ' The sample value 1 keeps VATRate visible in design mode, because only 0 is treated
             ' as empty.
             If IsDesignMode() Then Return 1
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.VATRate
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.VATRate, 0D)
         End Get
 
     End Property
@@ -568,7 +568,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term2InvoiceLineID_Cost As Decimal
         Get
             If IsDesignMode() Then Return 1
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.Cost
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.Cost, 0D)
         End Get
 
     End Property
@@ -688,7 +688,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term2InvoiceLineID_SubsidyAmt As Decimal
         Get
             If IsDesignMode() Then Return 1
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.SubsidyAmt
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.SubsidyAmt, 0D)
         End Get
 
     End Property
@@ -914,7 +914,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term2InvoiceLineID_Bursary1Amt As Decimal
         Get
             If IsDesignMode() Then Return 1
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.Bursary1Amt
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.Bursary1Amt, 0D)
         End Get
 
     End Property
@@ -981,7 +981,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term2InvoiceLineID_Bursary2Amt As Decimal
         Get
             If IsDesignMode() Then Return 1
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.Bursary2Amt
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.Bursary2Amt, 0D)
         End Get
 
     End Property

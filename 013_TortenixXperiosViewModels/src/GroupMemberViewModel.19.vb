@@ -41,7 +41,7 @@ Partial Public Class GroupMemberViewModel
             ' Design mode returns 1 rather than 0, so the amount is non-zero and the field stays
             ' visible in a dashboard layout at design time.
             If BootStrapper.IsDesignMode Then Return 1
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.RemissionAmt
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.RemissionAmt, 0D)
         End Get
     End Property
     Public ReadOnly Property Term2InvoiceLineID_RemissionAmt_Formatted As String
@@ -130,7 +130,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term2InvoiceLineID_DiscountCodeAmt As Decimal
         Get
             If BootStrapper.IsDesignMode Then Return 1
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.DiscountCodeAmt
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.DiscountCodeAmt, 0D)
         End Get
     End Property
     Public ReadOnly Property Term2InvoiceLineID_DiscountCodeAmt_Formatted As String
@@ -210,7 +210,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term2InvoiceLineID_SiblingDiscount As Decimal
         Get
             If BootStrapper.IsDesignMode Then Return 1
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.SiblingDiscount
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.SiblingDiscount, 0D)
         End Get
     End Property
     Public ReadOnly Property Term2InvoiceLineID_SiblingDiscount_Formatted As String
@@ -250,7 +250,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term2InvoiceLineID_MultiDiscount As Decimal
         Get
             If BootStrapper.IsDesignMode Then Return 1
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.MultiDiscount
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.MultiDiscount, 0D)
         End Get
     End Property
     Public ReadOnly Property Term2InvoiceLineID_MultiDiscount_Formatted As String
@@ -294,7 +294,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term2InvoiceLineID_Discount As Decimal
         Get
             If BootStrapper.IsDesignMode Then Return 1
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.Discount
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.Discount, 0D)
         End Get
     End Property
     Public ReadOnly Property Term2InvoiceLineID_Discount_Formatted As String
@@ -334,7 +334,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term2InvoiceLineID_DeliveryCharge As Decimal
         Get
             If BootStrapper.IsDesignMode Then Return 1
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.DeliveryCharge
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.DeliveryCharge, 0D)
         End Get
     End Property
     Public ReadOnly Property Term2InvoiceLineID_DeliveryCharge_Formatted As String
@@ -374,7 +374,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term2InvoiceLineID_GoodsValue As Decimal
         Get
             If BootStrapper.IsDesignMode Then Return 1
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.GoodsValue
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.GoodsValue, 0D)
         End Get
     End Property
     Public ReadOnly Property Term2InvoiceLineID_GoodsValue_Formatted As String
@@ -417,7 +417,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term2InvoiceLineID_VATValue As Decimal
         Get
             If BootStrapper.IsDesignMode Then Return 1
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.VATValue
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.VATValue, 0D)
         End Get
     End Property
     Public ReadOnly Property Term2InvoiceLineID_VATValue_Formatted As String
@@ -496,7 +496,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term2InvoiceLineID_LedgerCode As Guid
         Get
             If BootStrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.LedgerCode
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.LedgerCode, Guid.Empty)
         End Get
     End Property
     Public ReadOnly Property Term2InvoiceLineID_LedgerCode_Label As String
@@ -530,7 +530,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term2InvoiceLineID_ServiceType As Guid
         Get
             If BootStrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.ServiceType
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.ServiceType, Guid.Empty)
         End Get
     End Property
     Public ReadOnly Property Term2InvoiceLineID_ServiceType_Label As String
@@ -565,7 +565,7 @@ Partial Public Class GroupMemberViewModel
             ' Design mode returns 0, which the formatter maps to "Manual", so the designer always
             ' shows a named source type.
             If BootStrapper.IsDesignMode Then Return 0
-            Return Term2InvoiceLineID_DLInvoiceLineLK?.SourceType
+            Return If(Term2InvoiceLineID_DLInvoiceLineLK?.SourceType, CByte(0))
         End Get
     End Property
     ''' <summary>

@@ -15,7 +15,7 @@ Partial Public Class GroupMemberViewModel
             Else
                 ' The property is a non-nullable Decimal, so with no lookup loaded the Nothing
                 ' from ?. becomes 0. That 0 is indistinguishable from a real zero payment.
-                Return Term1InvoiceLineID_DLInvoiceLineLK?.PaidValue
+                Return If(Term1InvoiceLineID_DLInvoiceLineLK?.PaidValue, 0D)
 
             End If
 

@@ -28,7 +28,7 @@ Partial Public Class GroupMemberViewModel
             If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return 1D
             Else
-                Return Me.Term2InvoiceLineID_DLInvoiceLineLK?.PaidValue
+                Return If(Me.Term2InvoiceLineID_DLInvoiceLineLK?.PaidValue, 0D)
             End If
         End Get
     End Property

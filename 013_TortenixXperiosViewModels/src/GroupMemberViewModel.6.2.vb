@@ -136,7 +136,7 @@ Partial Public Class GroupMemberViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1.00
             Else
-                Return Term1InvoiceLineID_DLInvoiceLineLK?.SiblingDiscountValue
+                Return If(Term1InvoiceLineID_DLInvoiceLineLK?.SiblingDiscountValue, 0.0F)
             End If
         End Get
     End Property
@@ -247,7 +247,7 @@ Partial Public Class GroupMemberViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1.00
             Else
-                Return Term1InvoiceLineID_DLInvoiceLineLK?.MultiDiscountValue
+                Return If(Term1InvoiceLineID_DLInvoiceLineLK?.MultiDiscountValue, 0.0F)
             End If
         End Get
     End Property
@@ -309,7 +309,7 @@ Partial Public Class GroupMemberViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1.00
             Else
-                Return Term1InvoiceLineID_DLInvoiceLineLK?.UnitCharge
+                Return If(Term1InvoiceLineID_DLInvoiceLineLK?.UnitCharge, 0D)
             End If
         End Get
     End Property

@@ -158,7 +158,7 @@ Partial Public Class GroupMemberViewModel
 
                Return value
            Else
-               Return Term2InvoiceLineID_DLInvoiceLineLK?.SiblingDiscountValue
+               Return If(Term2InvoiceLineID_DLInvoiceLineLK?.SiblingDiscountValue, 0.0F)
            End If
        End Get
    End Property
@@ -275,7 +275,7 @@ Partial Public Class GroupMemberViewModel
 
                Return value
            Else
-               Return Term2InvoiceLineID_DLInvoiceLineLK?.MultiDiscountValue
+               Return If(Term2InvoiceLineID_DLInvoiceLineLK?.MultiDiscountValue, 0.0F)
            End If
        End Get
    End Property

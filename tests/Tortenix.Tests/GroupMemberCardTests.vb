@@ -36,6 +36,19 @@ Public Class GroupMemberCardTests
     End Function
 
     <Fact>
+    Public Async Function MemberWithNoTermInvoiceLinesReadsEmptyTermOneAndTwoFields() As Task
+        Await PickDatabaseAsync()
+        Dim Member = NewMember(New GroupMemberModel With {.GroupMemberID = Guid.NewGuid, .Status = "A"})
+
+        Assert.Equal(0D, Member.Term1InvoiceLineID_PaidValue + Member.Term2InvoiceLineID_PaidValue + Member.Term1InvoiceLineID_GoodsValue + Member.Term1InvoiceLineID_UnitCharge + Member.Term2InvoiceLineID_Cost + Member.Term2InvoiceLineID_VATValue)
+        Assert.Equal(Guid.Empty, Member.Term1InvoiceLineID_LedgerCode)
+        Assert.Equal(Guid.Empty, Member.Term2InvoiceLineID_TransID)
+        Assert.Equal(0, Member.Term2InvoiceLineID_TransLineNo)
+        Assert.Equal(CByte(0), Member.Term2InvoiceLineID_SourceType)
+        Assert.Equal(0.0F, Member.Term2InvoiceLineID_MultiDiscountValue)
+    End Function
+
+    <Fact>
     Public Async Function Term2LineLoadFinishingAfterTheLineIsChangedKeepsTheNewLine() As Task
         Await PickDatabaseAsync()
         Dim First As New DLInvoiceLineModel With {.TransLineID = Guid.NewGuid}
