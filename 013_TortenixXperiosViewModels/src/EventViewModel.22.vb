@@ -182,9 +182,9 @@ Partial Public Class EventViewModel
             End If
         ElseIf Me.ItemModel.WasDeleted Then
             Dim LKEventViewModel As LKEventViewModel = Nothing
-            If LKEventViewModelCollection IsNot Nothing Then
-                ' This branch expects VMLK to be set. With no entry for this EventID, the model
-                ' read straight after is Nothing.
+            If LKEventViewModelCollection IsNot Nothing AndAlso LKEventViewModelCollection.VMLK IsNot Nothing Then
+                ' A list that has not loaded its entries yet is left alone. With no entry for this
+                ' EventID, the model read straight after is Nothing.
                 LKEventViewModel = LKEventViewModelCollection.VMLK.Where(Function(m) m.ID = Me.EventID).FirstOrDefault
                 Dim LKEventModel As LKEventModel = If(LKEventViewModel Is Nothing, Nothing, LKEventViewModel.LKEventModel)
 
