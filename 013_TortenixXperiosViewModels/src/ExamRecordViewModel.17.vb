@@ -438,7 +438,7 @@ Partial Public Class ExamRecordViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return TuitionApplicant_TuitionApplicantLK?.HireRequired
+                Return If(TuitionApplicant_TuitionApplicantLK?.HireRequired, False)
             End If
         End Get
     End Property
@@ -594,7 +594,7 @@ Partial Public Class ExamRecordViewModel
             If Bootstrapper.IsDesignMode Then
                 Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                Return TuitionApplicant_TuitionApplicantLK?.Activity
+                Return If(TuitionApplicant_TuitionApplicantLK?.Activity, Guid.Empty)
             End If
         End Get
     End Property
@@ -841,7 +841,7 @@ Partial Public Class ExamRecordViewModel
                 ' List-mode zero check.
                 Return 1D
             Else
-                Return TuitionApplicant_TuitionApplicantLK?.Bursary1Amt
+                Return If(TuitionApplicant_TuitionApplicantLK?.Bursary1Amt, 0D)
             End If
         End Get
     End Property
@@ -957,7 +957,7 @@ Partial Public Class ExamRecordViewModel
                 ' mode.
                 Return 1D
             Else
-                Return TuitionApplicant_TuitionApplicantLK?.Bursary2Amt
+                Return If(TuitionApplicant_TuitionApplicantLK?.Bursary2Amt, 0D)
             End If
         End Get
     End Property

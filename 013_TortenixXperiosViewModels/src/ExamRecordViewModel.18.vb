@@ -171,7 +171,7 @@ Partial Public Class ExamRecordViewModel
             End If
             ' Discount is a non-nullable Decimal, so it has no separate "no value" state; the
             ' Browse visibility check can only test for zero.
-            Return Me.TuitionApplicant_TuitionApplicantLK?.Discount
+            Return If(Me.TuitionApplicant_TuitionApplicantLK?.Discount, 0D)
         End Get
     End Property
 
