@@ -635,10 +635,12 @@ Partial Public Class EventViewModel
         Set(ByVal value As Boolean)
             With Me
                 Dim oldvalue = .VenueRoom.HasValue
+                ' Ticking takes the first room the room picker offers; with none, the box still
+                ' reads False.
                 If value = False Then
                     .VenueRoom = Nothing
                 Else
-                    .VenueRoom = Nothing
+                    .VenueRoom = .GetAvailableLK(Of LKVenueRoomViewModel)()?.FirstOrDefault()?.ID
                 End If
                 .RaisePropertyChanged("VenueRoom_IsChecked")
                 .RaisePropertyChanged("VenueRoom_Visible")
