@@ -26,8 +26,6 @@ Partial Public Class ConsoleViewModel
             Case "ShowNews", "HideNews"
                 ShowNewsPanel = Not ShowNewsPanel
                 Return True
-            ' There is no Return in this case, so after a theme change the command still
-            ' passes through TerminateExistingOptionAsync and the second Select.
             Case "popup_RoyalLightTheme", "popup_RoyalDarkTheme", "popup_IGTheme", "popup_MetroTheme", "popup_MetroDarkTheme", "popup_Office2013Theme"
                 ' Cuts out the text between the prefix and the "Theme" suffix, e.g.
                 ' "popup_Office2013Theme": start 6, length 16 - 6 = 10, giving "Office2013".
@@ -44,10 +42,11 @@ Partial Public Class ConsoleViewModel
                 PopupMenuOpen = False
                 ' Bindings to CurrentTheme re-read after the style change.
                 RaisePropertyChanged("CurrentTheme")
+                Return True
         End Select
 
         ' Everything below runs only if the current option agrees to end. False is returned
-        ' with the earlier state unchanged, apart from a theme change already applied above.
+        ' with the earlier state unchanged.
         If Await TerminateExistingOptionAsync() = False Then Return False
 
         Select Case CStr(Param)

@@ -259,6 +259,48 @@ Public Class XperiosConsoleTests
     End Function
 
     ''' <summary>
+    ''' A theme picked from the popup while a main menu heading is open changes the theme and
+    ''' leaves the heading and its menu as they were.
+    ''' </summary>
+    <Fact>
+    Public Async Function ThemePickedFromThePopupLeavesTheOpenMenuHeadingAsItWas() As Task
+        Await StoreCustomerAndUserAsync(300103)
+        Dim Styles As New TestStyles
+        Bootstrapper.Bind(Of Tortenix.Core.ViewModels.IStyleManager)(Styles)
+        Dim Console = Await StartAsync()
+        Dim Press = CType(Console.MenuBarButtonCommand, Action(Of Object))
+        Press("Finance")
+        Assert.Equal("Finance", Console.CurrentSelectedMainMenuItem?.ItemKey)
+        Dim GridAction = Console.HamburgerMenuGridAction
+        Dim Themed As New TaskCompletionSource(Of Boolean)
+        AddHandler Console.PropertyChanged, Sub(Sender, e) If e.PropertyName = NameOf(Console.CurrentTheme) Then Themed.TrySetResult(True)
+
+        Press("popup_IGTheme")
+        Assert.True(Await Task.WhenAny(Themed.Task, Task.Delay(TimeSpan.FromSeconds(30))) Is Themed.Task, "The theme was not set")
+        Await Task.Delay(1000)
+
+        Assert.Equal("IG", Styles.Theme)
+        Assert.Equal("Finance", Console.CurrentSelectedMainMenuItem?.ItemKey)
+        Assert.Equal(GridAction, Console.HamburgerMenuGridAction)
+        Assert.Empty(Platform.Errors)
+    End Function
+
+    ''' <summary>The style manager (030's StyleManager in the program): it keeps the theme set.</summary>
+    Private Class TestStyles
+        Implements Tortenix.Core.ViewModels.IStyleManager
+
+        Public Theme As String = ""
+
+        Public Sub SetStyle(Optional ThemeName As String = "Dark") Implements Tortenix.Core.ViewModels.IStyleManager.SetStyle
+            Theme = ThemeName
+        End Sub
+
+        Public Function GetCurrentTheme() As String Implements Tortenix.Core.ViewModels.IStyleManager.GetCurrentTheme
+            Return Theme
+        End Function
+    End Class
+
+    ''' <summary>
     ''' The platform's UI calls (030's PlatformHelper in the program): the data folder is the test's
     ''' cache folder, error messages are kept, and every question is answered Yes (or No, while AnswerNo).
     ''' </summary>
