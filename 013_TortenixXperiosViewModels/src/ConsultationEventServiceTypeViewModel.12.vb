@@ -146,7 +146,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
             ' Design mode returns 0, which formats as "Not Required" and, in view mode, hides the
             ' field.
             If Bootstrapper.IsDesignMode Then Return 0
-            Return GroupID_GroupLK?.EvidenceRequired
+            Return If(GroupID_GroupLK?.EvidenceRequired, 0)
         End Get
     End Property
 
@@ -270,7 +270,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return False
             ' Boolean flags have no empty state, so their visibility never depends on the value.
-            Return GroupID_GroupLK?.RequestExperience
+            Return If(GroupID_GroupLK?.RequestExperience, False)
         End Get
     End Property
 
@@ -312,7 +312,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
     Public ReadOnly Property GroupID_RequestReason As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return GroupID_GroupLK?.RequestReason
+            Return If(GroupID_GroupLK?.RequestReason, False)
         End Get
     End Property
 
@@ -386,7 +386,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
     Public ReadOnly Property GroupID_RequestShareContactInfo As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return GroupID_GroupLK?.RequestShareContactInfo
+            Return If(GroupID_GroupLK?.RequestShareContactInfo, False)
         End Get
     End Property
 
@@ -425,7 +425,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
     Public ReadOnly Property GroupID_UsePartLevel As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return GroupID_GroupLK?.UsePartLevel
+            Return If(GroupID_GroupLK?.UsePartLevel, False)
         End Get
     End Property
 
@@ -501,7 +501,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
             ' Design mode returns 1. A value of 0 here would hide the field in a view-mode
             ' preview.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return GroupID_GroupLK?.Capacity
+            Return If(GroupID_GroupLK?.Capacity, 0)
         End Get
     End Property
 
@@ -538,7 +538,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
         Get
             ' Design mode returns 1, which formats as "Dont Allow".
             If Bootstrapper.IsDesignMode Then Return 1
-            Return GroupID_GroupLK?.OverCapacityOption
+            Return If(GroupID_GroupLK?.OverCapacityOption, 0)
         End Get
     End Property
 

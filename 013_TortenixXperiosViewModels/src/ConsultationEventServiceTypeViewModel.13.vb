@@ -79,7 +79,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
-                Return SchoolID_SchoolLK?.SchoolType
+                Return If(SchoolID_SchoolLK?.SchoolType, Guid.Empty)
             End If
         End Get
     End Property
@@ -335,7 +335,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 ' The lookup returns Nothing when no school is linked. In that case the
                 ' property reads as Byte's default, which the formatter below shows as
                 ' "Standard Breaks".
-                Return SchoolID_SchoolLK?.AlternativeTermBreak
+                Return If(SchoolID_SchoolLK?.AlternativeTermBreak, 0)
             End If
         End Get
     End Property

@@ -273,7 +273,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
       ' At design time the category is fixed at 1, so the formatted text shows whatever the enum
       ' list gives for key 1.
       If Bootstrapper.IsDesignMode Then Return 1
-      Return ServiceType_ServiceTypeLK?.ServiceTypeCategory
+      Return If(ServiceType_ServiceTypeLK?.ServiceTypeCategory, 0)
     End Get
   End Property
 
@@ -370,7 +370,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
   Public ReadOnly Property ServiceType_LedgerCode As Guid
     Get
       If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Return ServiceType_ServiceTypeLK?.LedgerCode
+      Return If(ServiceType_ServiceTypeLK?.LedgerCode, Guid.Empty)
     End Get
   End Property
 
@@ -655,7 +655,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
   Public ReadOnly Property ServiceType_OfferDiscountCodes As Boolean
     Get
       If Bootstrapper.IsDesignMode Then Return False
-      Return ServiceType_ServiceTypeLK?.OfferDiscountCodes
+      Return If(ServiceType_ServiceTypeLK?.OfferDiscountCodes, False)
     End Get
   End Property
 
@@ -699,7 +699,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
   Public ReadOnly Property ServiceType_DaysOffersOpen As Byte
     Get
       If Bootstrapper.IsDesignMode Then Return 1
-      Return ServiceType_ServiceTypeLK?.DaysOffersOpen
+      Return If(ServiceType_ServiceTypeLK?.DaysOffersOpen, 0)
     End Get
   End Property
 
@@ -781,7 +781,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
   Public ReadOnly Property ServiceType_OfferNotificationFrequency As Byte
     Get
       If Bootstrapper.IsDesignMode Then Return 1
-      Return ServiceType_ServiceTypeLK?.OfferNotificationFrequency
+      Return If(ServiceType_ServiceTypeLK?.OfferNotificationFrequency, 0)
     End Get
   End Property
 

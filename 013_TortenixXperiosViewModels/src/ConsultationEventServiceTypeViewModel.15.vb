@@ -44,7 +44,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 					Return 1
 				End If
 				' Byte limits the stored value to 0 through 255.
-				Return ServiceType_ServiceTypeLK?.DaysInvitesOpen
+				Return If(ServiceType_ServiceTypeLK?.DaysInvitesOpen, 0)
 			End Get
 	End Property
 	Public ReadOnly Property ServiceType_DaysInvitesOpen_Label() As String
@@ -140,7 +140,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 					Return 1
 				End If
 				' Byte limits the stored value to 0 through 255.
-				Return ServiceType_ServiceTypeLK?.InviteNotificationFrequency
+				Return If(ServiceType_ServiceTypeLK?.InviteNotificationFrequency, 0)
 			End Get
 	End Property
 	Public ReadOnly Property ServiceType_InviteNotificationFrequency_Label() As String
@@ -281,7 +281,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 					' design mode it is hidden whenever the view mode is Read.
 					Return BookingTypeEnum.Individual
 				End If
-				Return ServiceType_ServiceTypeLK?.BookingType
+				Return If(ServiceType_ServiceTypeLK?.BookingType, 0)
 			End Get
 	End Property
 	Public ReadOnly Property ServiceType_BookingType_Formatted As String
@@ -596,7 +596,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 				If Bootstrapper.IsDesignMode = True Then
 					Return False
 				End If
-				Return ServiceType_ServiceTypeLK?.ShowInCatalog
+				Return If(ServiceType_ServiceTypeLK?.ShowInCatalog, False)
 			End Get
 	End Property
 	Public ReadOnly Property ServiceType_ShowInCatalog_Label() As String
@@ -688,7 +688,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 				If Bootstrapper.IsDesignMode = True Then
 					Return False
 				End If
-				Return ServiceType_ServiceTypeLK?.RequestAdditionalContactsIfAdult
+				Return If(ServiceType_ServiceTypeLK?.RequestAdditionalContactsIfAdult, False)
 			End Get
 	End Property
 	Public ReadOnly Property ServiceType_RequestAdditionalContactsIfAdult_Label() As String
@@ -856,7 +856,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 				If Bootstrapper.IsDesignMode = True Then
 					Return 1.0
 				End If
-				Return ServiceType_ServiceTypeLK?.MultiActivityDiscountValue
+				Return If(ServiceType_ServiceTypeLK?.MultiActivityDiscountValue, 0)
 			End Get
 	End Property
 	Public ReadOnly Property ServiceType_MultiActivityDiscountValue_Formatted() As String
@@ -919,7 +919,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 				If Bootstrapper.IsDesignMode = True Then
 					Return 1.0
 				End If
-				Return ServiceType_ServiceTypeLK?.MultiActivityAdultDiscount
+				Return If(ServiceType_ServiceTypeLK?.MultiActivityAdultDiscount, 0)
 			End Get
 	End Property
 	Public ReadOnly Property ServiceType_MultiActivityAdultDiscount_Formatted() As String
@@ -979,7 +979,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 				If Bootstrapper.IsDesignMode = True Then
 					Return 1
 				End If
-				Return ServiceType_ServiceTypeLK?.MultiActivityDiscountMaxNo
+				Return If(ServiceType_ServiceTypeLK?.MultiActivityDiscountMaxNo, 0)
 			End Get
 	End Property
 	Public ReadOnly Property ServiceType_MultiActivityDiscountMaxNo_Label() As String

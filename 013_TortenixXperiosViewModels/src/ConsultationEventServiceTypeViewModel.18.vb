@@ -56,7 +56,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
     Public ReadOnly Property ServiceType_SendServiceRequestAndChangeEmail As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Me.ServiceType_ServiceTypeLK?.SendServiceRequestAndChangeEmail
+            Return If(Me.ServiceType_ServiceTypeLK?.SendServiceRequestAndChangeEmail, False)
         End Get
     End Property
 
@@ -64,7 +64,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
     Public ReadOnly Property ServiceType_AllowRequestWithdrawal As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Me.ServiceType_ServiceTypeLK?.AllowRequestWithdrawal
+            Return If(Me.ServiceType_ServiceTypeLK?.AllowRequestWithdrawal, False)
         End Get
     End Property
 
@@ -72,7 +72,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
     Public ReadOnly Property ServiceType_SLABased As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Me.ServiceType_ServiceTypeLK?.SLABased
+            Return If(Me.ServiceType_ServiceTypeLK?.SLABased, False)
         End Get
     End Property
 
@@ -496,7 +496,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
     Public ReadOnly Property Study_ServiceType As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Me.Study_StudyLK?.ServiceType
+            Return If(Me.Study_StudyLK?.ServiceType, Guid.Empty)
         End Get
     End Property
 
@@ -536,7 +536,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
     Public ReadOnly Property Study_StartDate As Date
         Get
             If Bootstrapper.IsDesignMode Then Return CType("01-Jan-2000", Date)
-            Return Me.Study_StudyLK?.StartDate
+            Return If(Me.Study_StudyLK?.StartDate, Date.MinValue)
         End Get
     End Property
 
@@ -591,7 +591,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
     Public ReadOnly Property Study_EndDate As Date
         Get
             If Bootstrapper.IsDesignMode Then Return CType("01-Jan-2000", Date)
-            Return Me.Study_StudyLK?.EndDate
+            Return If(Me.Study_StudyLK?.EndDate, Date.MinValue)
         End Get
     End Property
 
@@ -643,7 +643,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
     Public ReadOnly Property Study_AcademicYear As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Me.Study_StudyLK?.AcademicYear
+            Return If(Me.Study_StudyLK?.AcademicYear, Guid.Empty)
         End Get
     End Property
 
@@ -824,7 +824,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
     Public ReadOnly Property Study_VATCode As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Me.Study_StudyLK?.VATCode
+            Return If(Me.Study_StudyLK?.VATCode, Guid.Empty)
         End Get
     End Property
 
@@ -861,7 +861,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
     Public ReadOnly Property Study_PaymentDueBy As Date
         Get
             If Bootstrapper.IsDesignMode Then Return CType("01-Jan-2000", Date)
-            Return Me.Study_StudyLK?.PaymentDueBy
+            Return If(Me.Study_StudyLK?.PaymentDueBy, Date.MinValue)
         End Get
     End Property
 
@@ -913,7 +913,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
     Public ReadOnly Property Study_OfferInstallments As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Me.Study_StudyLK?.OfferInstallments
+            Return If(Me.Study_StudyLK?.OfferInstallments, False)
         End Get
     End Property
 

@@ -415,7 +415,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 ' The design-mode sample is False, so a designer checkbox appears unchecked.
                 Return False
             Else
-                Return TeacherID_TeacherLK?.QualifiedTeacher
+                Return If(TeacherID_TeacherLK?.QualifiedTeacher, False)
             End If
         End Get
     End Property
@@ -833,7 +833,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return TeacherID_TeacherLK?.VisionModerator
+                Return If(TeacherID_TeacherLK?.VisionModerator, False)
             End If
         End Get
     End Property
@@ -886,7 +886,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
             If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
-                Return TeacherID_TeacherLK?.VisionAdministrator
+                Return If(TeacherID_TeacherLK?.VisionAdministrator, False)
             End If
         End Get
     End Property

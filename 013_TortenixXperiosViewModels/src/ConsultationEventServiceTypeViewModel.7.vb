@@ -141,7 +141,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Return CDate("01-Jan-2000")
             End If
 
-            Return EventID_EventLK?.StartDate
+            Return If(EventID_EventLK?.StartDate, Date.MinValue)
         End Get
     End Property
 
@@ -212,7 +212,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Return CDate("01-Jan-2000")
             End If
 
-            Return EventID_EventLK?.EndDate
+            Return If(EventID_EventLK?.EndDate, Date.MinValue)
         End Get
     End Property
 
@@ -275,7 +275,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
-            Return EventID_EventLK?.AcademicYear
+            Return If(EventID_EventLK?.AcademicYear, Guid.Empty)
         End Get
     End Property
 
@@ -834,7 +834,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Return 1
             End If
 
-            Return EventID_EventLK?.AgeFrom
+            Return If(EventID_EventLK?.AgeFrom, 0)
         End Get
     End Property
 
@@ -881,7 +881,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Return 1
             End If
 
-            Return EventID_EventLK?.AgeTo
+            Return If(EventID_EventLK?.AgeTo, 0)
         End Get
     End Property
 
@@ -928,7 +928,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
-            Return EventID_EventLK?.ServiceType
+            Return If(EventID_EventLK?.ServiceType, Guid.Empty)
         End Get
     End Property
 
@@ -977,7 +977,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Return 1D
             End If
 
-            Return EventID_EventLK?.Cost
+            Return If(EventID_EventLK?.Cost, 0)
         End Get
     End Property
 
@@ -1044,7 +1044,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Return 1D
             End If
 
-            Return EventID_EventLK?.Deposit
+            Return If(EventID_EventLK?.Deposit, 0)
         End Get
     End Property
 
@@ -1111,7 +1111,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Return 1D
             End If
 
-            Return EventID_EventLK?.LeadDelegateCost
+            Return If(EventID_EventLK?.LeadDelegateCost, 0)
         End Get
     End Property
 
