@@ -820,15 +820,15 @@ Public Class ContactActivityEventViewModel
         ' A model already held means no server call; the empty reply stands in for success.
         If ItemModel IsNot Nothing Then Return New ServerReplyContext
 
-        ' Loads by the current ContactActivityEvent ID with dependants mask 0.
+        ' No record is held, so this loads by the lookup row's ID with dependants mask 0.
         Return Await GetItemAsync(0)
 
     End Function
 
 
     Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = Nothing) As Task(Of ServerReplyContext)
-        ' Reloads by the ID held in this item's own ContactActivityEvent property.
-        Return Await GetItemAsync(ContactActivityEvent, IncludeDependantsMask)
+        ' Reloads by the ID of this item's record, or of its lookup row while no record is held.
+        Return Await GetItemAsync(If(ItemModel?.ContactActivityEvent, If(LKViewModel?.ID, Guid.Empty)), IncludeDependantsMask)
     End Function
 
     ''' <summary>
