@@ -749,7 +749,7 @@ Partial Public Class ContactActivityViewModel
                     Case 32
                         sReturn = "Teacher"
                     Case 32768
-                        sReturn = "XperiosTeacher"
+                        sReturn = "XperiosCustomer"
                     Case 4
                         sReturn = "Crediror"
                     Case 512

@@ -33,4 +33,18 @@ Public Class ContactActivityTests
         Assert.Equal("j.price@valley.example", Row.Email)
     End Function
 
+    ''' <summary>
+    ''' The user's contact category is named after its flag: 32768 is a customer, 1024 a teacher.
+    ''' </summary>
+    <Fact>
+    Public Sub UserContactCategoryIsNamedAfterItsFlag()
+        Dim User = Guid.NewGuid
+        Dim Activity As New ContactActivityViewModel(Nothing, False, New ContactActivityModel With {.UserID = User})
+
+        Activity.UserID_ContactLK = New LKContactViewModel With {.LKContactModel = New LKContactModel With {.ContactID = User, .ContactCategory = 32768}}
+        Assert.Equal("XperiosCustomer", Activity.UserID_ContactCategory_Formatted)
+        Activity.UserID_ContactLK = New LKContactViewModel With {.LKContactModel = New LKContactModel With {.ContactID = User, .ContactCategory = 1024}}
+        Assert.Equal("XperiosTeacher", Activity.UserID_ContactCategory_Formatted)
+    End Sub
+
 End Class
