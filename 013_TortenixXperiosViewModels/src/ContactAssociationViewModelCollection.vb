@@ -1094,6 +1094,7 @@ Public Class ContactAssociationViewModelCollection
                 .ContactID = ContactAssociationViewModel.ContactID,
                 .Recipient = ContactAssociationViewModel.ChildContactID,
                 .Email = ContactAssociationViewModel.Email,
+                .Mobile = ContactAssociationViewModel.ChildContactID_Mobile1,
                 .Individual = ContactAssociationViewModel.ChildContactID_Individual,
                 .Title = ContactAssociationViewModel.ChildContactID_Title,
                 .FirstName = ContactAssociationViewModel.ChildContactID_FirstName,

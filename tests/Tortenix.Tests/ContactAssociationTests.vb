@@ -1,3 +1,4 @@
+Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
@@ -43,6 +44,32 @@ Public Class ContactAssociationTests
             Assert.Equal(Organisation, Row.ContactID)
             Assert.Equal(Association.ContactAssociation, Row.ContactAssociation)
         End Using
+    End Function
+
+    ''' <summary>
+    ''' A text message from an organisation goes to its associated contacts: each association's
+    ''' contact with a mobile number is a recipient, under that number.
+    ''' </summary>
+    <Fact>
+    Public Async Function TextMessageOfAnOrganisationGoesToItsAssociatedContactsMobile() As Task
+        Await PickDatabaseAsync()
+        Dim Organisation As Guid = Guid.NewGuid
+        Dim Person As New ContactModel With {.ContactName = "Price", .FirstName = "Jo", .Individual = True, .Mobile1 = "07700 900123"}
+        CreateLocalTables()
+        Using Proxy As New ContactProxy
+            Assert.True((Await Proxy.UpdateContactToSyncAsync(True, Person)).Success)
+        End Using
+        ' The organisation's card, shown in a panel as the console shows it.
+        Dim Card As New ContactViewModel
+        Card.SetRootViewModel(Card)
+        Dim Panel As New DisplayPanelViewModel With {.ViewModel = Card}
+        Dim Associations As New ContactAssociationViewModelCollection(Card, Card, False)
+        Await Associations.AddAssociationAsync(New ContactAssociationViewModel(Associations, False, New ContactAssociationModel, New LKContactAssociationViewModel With {.LKContactAssociationModel = New LKContactAssociationModel With {.ContactID = Organisation}}, False) With {.ContactID = Organisation, .ChildContactID = Person.ContactID})
+        Dim Message As New CommunicationsViewModel(Card, Card, CommunicationsViewModel.CommunicationModeEnum.SMS)
+
+        Await Associations.GetAssociationCommunicationInfoAsync(Message, CommunicationsViewModel.CommunicationModeEnum.SMS)
+
+        Assert.Equal("07700 900123", Assert.Single(Message.Recipients).Mobile)
     End Function
 
 End Class
