@@ -598,7 +598,7 @@ Partial Public Class ContactActivityViewModel
     Public ReadOnly Property UserID_CreatedDate As Date
         Get
             If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
-            Return UserID_ContactLK?.CreatedDate
+            Return If(UserID_ContactLK?.CreatedDate, Date.MinValue)
         End Get
     End Property
 
@@ -718,7 +718,7 @@ Partial Public Class ContactActivityViewModel
             ' In design mode the value is 0, which the formatter maps to "None" and the visibility
             ' rule treats as empty.
             If Bootstrapper.IsDesignMode Then Return 0
-            Return UserID_ContactLK?.ContactCategory
+            Return If(UserID_ContactLK?.ContactCategory, 0)
         End Get
     End Property
 

@@ -307,7 +307,7 @@ Partial Public Class ContactActivityViewModel
             ' The design value 1 is non-zero, so the search-mode check shows the field in the
             ' designer.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return UserID_ContactLK?.Longitude
+            Return If(UserID_ContactLK?.Longitude, 0)
         End Get
     End Property
 
@@ -371,7 +371,7 @@ Partial Public Class ContactActivityViewModel
     Public ReadOnly Property UserID_Latitude As Single
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return UserID_ContactLK?.Latitude
+            Return If(UserID_ContactLK?.Latitude, 0)
         End Get
     End Property
 
@@ -432,7 +432,7 @@ Partial Public Class ContactActivityViewModel
         Get
             ' In design mode the flag shows as False.
             If Bootstrapper.IsDesignMode Then Return False
-            Return UserID_ContactLK?.BlockAllCommunication
+            Return If(UserID_ContactLK?.BlockAllCommunication, False)
         End Get
     End Property
 
@@ -633,7 +633,7 @@ Partial Public Class ContactActivityViewModel
     Public ReadOnly Property UserID_UserArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return UserID_ContactLK?.UserArchive
+            Return If(UserID_ContactLK?.UserArchive, False)
         End Get
     End Property
 
@@ -673,7 +673,7 @@ Partial Public Class ContactActivityViewModel
     Public ReadOnly Property UserID_DebtorArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return UserID_ContactLK?.DebtorArchive
+            Return If(UserID_ContactLK?.DebtorArchive, False)
         End Get
     End Property
 
@@ -713,7 +713,7 @@ Partial Public Class ContactActivityViewModel
     Public ReadOnly Property UserID_SchoolArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return UserID_ContactLK?.SchoolArchive
+            Return If(UserID_ContactLK?.SchoolArchive, False)
         End Get
     End Property
 
@@ -753,7 +753,7 @@ Partial Public Class ContactActivityViewModel
     Public ReadOnly Property UserID_CentreArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return UserID_ContactLK?.CentreArchive
+            Return If(UserID_ContactLK?.CentreArchive, False)
         End Get
     End Property
 
@@ -793,7 +793,7 @@ Partial Public Class ContactActivityViewModel
     Public ReadOnly Property UserID_TeacherArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return UserID_ContactLK?.TeacherArchive
+            Return If(UserID_ContactLK?.TeacherArchive, False)
         End Get
     End Property
 
@@ -833,7 +833,7 @@ Partial Public Class ContactActivityViewModel
     Public ReadOnly Property UserID_BookerArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return UserID_ContactLK?.BookerArchive
+            Return If(UserID_ContactLK?.BookerArchive, False)
         End Get
     End Property
 
@@ -873,7 +873,7 @@ Partial Public Class ContactActivityViewModel
     Public ReadOnly Property UserID_PupilArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return UserID_ContactLK?.PupilArchive
+            Return If(UserID_ContactLK?.PupilArchive, False)
         End Get
     End Property
 
@@ -913,7 +913,7 @@ Partial Public Class ContactActivityViewModel
     Public ReadOnly Property UserID_RepairerArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return UserID_ContactLK?.RepairerArchive
+            Return If(UserID_ContactLK?.RepairerArchive, False)
         End Get
     End Property
 
@@ -953,7 +953,7 @@ Partial Public Class ContactActivityViewModel
     Public ReadOnly Property UserID_CustomerArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return UserID_ContactLK?.CustomerArchive
+            Return If(UserID_ContactLK?.CustomerArchive, False)
         End Get
     End Property
 
@@ -1047,7 +1047,7 @@ Partial Public Class ContactActivityViewModel
             ' The design value 1 is non-zero, so the search-mode check keeps the field visible in
             ' the designer.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return UserID_ContactLK?.CustomerNo
+            Return If(UserID_ContactLK?.CustomerNo, 0)
         End Get
     End Property
 

@@ -47,4 +47,17 @@ Public Class ContactActivityTests
         Assert.Equal("XperiosTeacher", Activity.UserID_ContactCategory_Formatted)
     End Sub
 
+    ''' <summary>
+    ''' An activity whose user's contact lookup is not held reads the user's fields as empty.
+    ''' </summary>
+    <Fact>
+    Public Sub ActivityWithNoUserLookupReadsTheUsersFieldsAsEmpty()
+        Dim Activity As New ContactActivityViewModel(Nothing, False, New ContactActivityModel With {.UserID = Guid.NewGuid})
+
+        Assert.Equal("None", Activity.UserID_ContactCategory_Formatted)
+        Assert.Equal(Date.MinValue, Activity.UserID_CreatedDate)
+        Assert.False(Activity.UserID_BlockAllCommunication)
+        Assert.Equal(0, Activity.UserID_CustomerNo)
+    End Sub
+
 End Class
