@@ -113,7 +113,7 @@ Partial Public Class DLInvoiceLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
-                Return Me.SubsidyTransLineID_DLInvoiceLineLK?.PaidValue
+                Return If(Me.SubsidyTransLineID_DLInvoiceLineLK?.PaidValue, 0D)
             End If
         End Get
     End Property

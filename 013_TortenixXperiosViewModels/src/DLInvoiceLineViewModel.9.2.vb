@@ -188,7 +188,7 @@ Partial Public Class DLInvoiceLineViewModel
                 ' amount rather than a hidden one.
                 Return 1.0
             Else
-                Return SubsidyTransLineID_DLInvoiceLineLK?.Bursary1Amt
+                Return If(SubsidyTransLineID_DLInvoiceLineLK?.Bursary1Amt, 0D)
             End If
         End Get
 
@@ -243,7 +243,7 @@ Partial Public Class DLInvoiceLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1.0
             Else
-                Return SubsidyTransLineID_DLInvoiceLineLK?.Bursary2Amt
+                Return If(SubsidyTransLineID_DLInvoiceLineLK?.Bursary2Amt, 0D)
             End If
         End Get
 
@@ -338,7 +338,7 @@ Partial Public Class DLInvoiceLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1.0
             Else
-                Return SubsidyTransLineID_DLInvoiceLineLK?.RemissionAmt
+                Return If(SubsidyTransLineID_DLInvoiceLineLK?.RemissionAmt, 0D)
             End If
         End Get
 
@@ -433,7 +433,7 @@ Partial Public Class DLInvoiceLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1.0
             Else
-                Return SubsidyTransLineID_DLInvoiceLineLK?.DiscountCodeAmt
+                Return If(SubsidyTransLineID_DLInvoiceLineLK?.DiscountCodeAmt, 0D)
             End If
         End Get
 
@@ -650,7 +650,7 @@ Partial Public Class DLInvoiceLineViewModel
                 ' Non-zero design-time sample, so the designer previews the field as visible.
                 Return 1.0
             Else
-                Return SubsidyTransLineID_DLInvoiceLineLK?.SiblingDiscountValue
+                Return If(SubsidyTransLineID_DLInvoiceLineLK?.SiblingDiscountValue, 0.0F)
             End If
         End Get
 
@@ -705,7 +705,7 @@ Partial Public Class DLInvoiceLineViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 1.0
             Else
-                Return SubsidyTransLineID_DLInvoiceLineLK?.SiblingDiscount
+                Return If(SubsidyTransLineID_DLInvoiceLineLK?.SiblingDiscount, 0D)
             End If
         End Get
 

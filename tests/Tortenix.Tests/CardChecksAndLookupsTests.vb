@@ -275,6 +275,9 @@ Public Class CardChecksAndLookupsTests
         AddHandler Line.PropertyChanged, Sub(Sender, e) Told.Enqueue(e.PropertyName)
 
         Dim Shown = Line.SubsidyTransLineID_TransLineNo
+        ' Until the subsidy line is held, its amounts read 0.
+        Assert.Equal(0D, Line.SubsidyTransLineID_Bursary1Amt + Line.SubsidyTransLineID_PaidValue)
+        Assert.Equal(0.0F, Line.SubsidyTransLineID_SiblingDiscountValue)
         Dim Deadline = Date.Now.AddSeconds(10)
         Do Until Told.Any(Function(x) x = "" OrElse x = NameOf(Line.SubsidyTransLineID_TransLineNo))
             Assert.True(Date.Now < Deadline, "The line was not told that its subsidy line had loaded: " & String.Join(" | ", Platform.Errors))
