@@ -22,7 +22,7 @@ Public Class GroupMemberCardTests
     End Function
 
     <Fact>
-    Public Async Function MemberWithNoEarlierMembershipReadsEmptyProgressedFromFields() As Task
+    Public Async Function NewMemberReadsTheFieldsOfItsEarlierMembershipAndTermLinesAsEmpty() As Task
         Await PickDatabaseAsync()
         Dim Member = NewMember(New GroupMemberModel With {.GroupMemberID = Guid.NewGuid, .Status = "A"})
 
@@ -33,13 +33,7 @@ Public Class GroupMemberCardTests
         Assert.False(Member.ProgressedFrom_UseOfferProcess)
         Assert.Equal(Date.MinValue, Member.ProgressedFrom_ApplicationDateTime)
         Assert.Equal(0D, Member.ProgressedFrom_Bursary1Amt + Member.ProgressedFrom_Bursary2Amt + Member.ProgressedFrom_Discount)
-    End Function
-
-    <Fact>
-    Public Async Function MemberWithNoTermInvoiceLinesReadsEmptyTermOneAndTwoFields() As Task
-        Await PickDatabaseAsync()
-        Dim Member = NewMember(New GroupMemberModel With {.GroupMemberID = Guid.NewGuid, .Status = "A"})
-
+        ' Nor a first or second term invoice line.
         Assert.Equal(0D, Member.Term1InvoiceLineID_PaidValue + Member.Term2InvoiceLineID_PaidValue + Member.Term1InvoiceLineID_GoodsValue + Member.Term1InvoiceLineID_UnitCharge + Member.Term2InvoiceLineID_Cost + Member.Term2InvoiceLineID_VATValue)
         Assert.Equal(Guid.Empty, Member.Term1InvoiceLineID_LedgerCode)
         Assert.Equal(Guid.Empty, Member.Term2InvoiceLineID_TransID)
