@@ -957,7 +957,7 @@ Partial Public Class ContactActivityItemViewModel
                     Case 32
                         strResult = "Teacher"
                     Case 32768
-                        strResult = "XperiosTeacher"
+                        strResult = "XperiosCustomer"
                     Case 4
                         strResult = "Crediror"
                     Case 512

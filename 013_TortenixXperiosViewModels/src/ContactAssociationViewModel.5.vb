@@ -688,8 +688,6 @@ Partial Public Class ContactAssociationViewModel
                     ' only returned when user code supplied formatted text.
                     Case 0 : Return "None"
                     Case 1 : Return "User"
-                    ' Both 1024 and 32768 format as "XperiosTeacher", so the text alone cannot
-                    ' tell these codes apart.
                     Case 1024 : Return "XperiosTeacher"
                     Case 128 : Return "Prospect"
                     Case 16 : Return "Centre"
@@ -697,7 +695,7 @@ Partial Public Class ContactAssociationViewModel
                     Case 2 : Return "Debtor"
                     Case 256 : Return "ParentGuardian"
                     Case 32 : Return "Teacher"
-                    Case 32768 : Return "XperiosTeacher"
+                    Case 32768 : Return "XperiosCustomer"
                     Case 4 : Return "Crediror"
                     Case 512 : Return "Pupil"
                     Case 64 : Return "Booker"

@@ -1780,8 +1780,8 @@ Partial Public Class ContactLoginViewModel
                         FormattedText = "ParentGuardian"
                     Case 32    '32:Teacher
                         FormattedText = "Teacher"
-                    Case 32768    '32768:XperiosTeacher
-                        FormattedText = "XperiosTeacher"
+                    Case 32768    '32768:XperiosCustomer
+                        FormattedText = "XperiosCustomer"
                     Case 4    '4:Crediror
                         FormattedText = "Crediror"
                     Case 512    '512:Pupil

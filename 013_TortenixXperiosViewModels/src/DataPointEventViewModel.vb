@@ -1400,7 +1400,7 @@ Partial Public Class DataPointEventViewModel
                     Case ContactModel.ContactCategoryEnum.Debtor : Data = "Debtor"
                     Case ContactModel.ContactCategoryEnum.ParentGuardian : Data = "ParentGuardian"
                     Case ContactModel.ContactCategoryEnum.Teacher : Data = "Teacher"
-                    Case ContactModel.ContactCategoryEnum.XperiosCustomer : Data = "XperiosTeacher"
+                    Case ContactModel.ContactCategoryEnum.XperiosCustomer : Data = "XperiosCustomer"
                     Case ContactModel.ContactCategoryEnum.Creditor : Data = "Creditor"
                     Case ContactModel.ContactCategoryEnum.Pupil : Data = "Pupil"
                     Case ContactModel.ContactCategoryEnum.Booker : Data = "Booker"

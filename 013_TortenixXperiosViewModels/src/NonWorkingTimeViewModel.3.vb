@@ -871,7 +871,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Case 2 : strRet = "Debtor"
                     Case 256 : strRet = "ParentGuardian"
                     Case 32 : strRet = "Teacher"
-                    Case 32768 : strRet = "XperiosTeacher"
+                    Case 32768 : strRet = "XperiosCustomer"
                     Case 4 : strRet = "Crediror"
                     Case 512 : strRet = "Pupil"
                     Case 64 : strRet = "Booker"

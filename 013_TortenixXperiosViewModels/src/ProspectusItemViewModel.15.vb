@@ -755,8 +755,6 @@ Partial Public Class ProspectusItemViewModel
                     ' through XperiosLanguage, unlike the labels.
                     Case 0 : Return "None"
                     Case 1 : Return "User"
-                    ' Both 1024 and 32768 produce "XperiosTeacher", so the text alone cannot
-                    ' tell which of the two codes is stored.
                     Case 1024 : Return "XperiosTeacher"
                     Case 128 : Return "Prospect"
                     Case 16 : Return "Centre"
@@ -764,7 +762,7 @@ Partial Public Class ProspectusItemViewModel
                     Case 2 : Return "Debtor"
                     Case 256 : Return "ParentGuardian"
                     Case 32 : Return "Teacher"
-                    Case 32768 : Return "XperiosTeacher"
+                    Case 32768 : Return "XperiosCustomer"
                     Case 4 : Return "Crediror"
                     Case 512 : Return "Pupil"
                     Case 64 : Return "Booker"

@@ -1048,7 +1048,7 @@ Partial Public Class TaskItemViewModel
                     Case 32
                         strFormatted = "Teacher"
                     Case 32768
-                        strFormatted = "XperiosTeacher"
+                        strFormatted = "XperiosCustomer"
                     Case 4
                         strFormatted = "Creditor"
                     Case 512
