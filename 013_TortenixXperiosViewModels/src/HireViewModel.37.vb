@@ -23,9 +23,12 @@ Public Partial Class HireViewModel
 #End Region
     Protected Async Function LoadResourceAsync() As Task(Of ServerReplyContext)
         ' Unlike evidence and teacher contact, resources are re-read on every call.
-        Await ParentCollection.ResourceAssignmentViewModelCollection.UpdateListAsync(DataEnums.ObjectStateActionEnum.Read)
+        Dim oServerReplyContext As ServerReplyContext = Await ParentCollection.ResourceAssignmentViewModelCollection.UpdateListAsync(DataEnums.ObjectStateActionEnum.Read)
 
-        Return Await MyBase.AfterUpdateUserCodeAsync()
+        If Not oServerReplyContext.Success Then
+            BaseViewModel.DisplayErrorMessage("LoadAsync Resources", oServerReplyContext.ErrorContext, True, Nothing)
+        End If
+        Return oServerReplyContext
     End Function
     Protected Async Function LoadEvidenceAsync() As Task(Of ServerReplyContext)
         Dim oServerReplyContext As New ServerReplyContext
