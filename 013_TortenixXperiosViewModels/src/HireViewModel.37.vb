@@ -27,8 +27,9 @@ Public Partial Class HireViewModel
 
         If Not oServerReplyContext.Success Then
             BaseViewModel.DisplayErrorMessage("LoadAsync Resources", oServerReplyContext.ErrorContext, True, Nothing)
+            Return oServerReplyContext
         End If
-        Return oServerReplyContext
+        Return Await MyBase.AfterUpdateUserCodeAsync()
     End Function
     Protected Async Function LoadEvidenceAsync() As Task(Of ServerReplyContext)
         Dim oServerReplyContext As New ServerReplyContext
